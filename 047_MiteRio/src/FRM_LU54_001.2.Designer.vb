@@ -1,0 +1,55 @@
+Partial Class FRM_LU54_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Label1 As Label
+    Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents btnSyosai As Button
+    Friend WithEvents btnSearch As Button
+    Friend WithEvents lblTokskRm As Label
+    Friend WithEvents txtTokskCd As Ctl_GcCdBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents lblDenNo_Title As Label
+    Friend WithEvents Label71 As Label
+    Friend WithEvents txtDenNoFr As Ctl_GcColorText
+    Friend WithEvents DropDownButton11 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtDenNoTo As Ctl_GcColorText
+    Friend WithEvents DropDownButton12 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents txtDenYmdTo As Ctl_GcColorDate
+    Friend WithEvents txtDenYmdFr As Ctl_GcColorDate
+    Friend WithEvents lblDenYmd_Title As Label
+    Friend WithEvents Label61 As Label
+    Friend WithEvents lblHinRm As Label
+    Friend WithEvents txtHinCd As Ctl_GcCdBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents lblDenJigyo As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents txtSirskCd As Ctl_GcCdBox
+    Friend WithEvents lblSirskRm As Label
+    Friend WithEvents pnlTaisyo As Panel
+    Friend WithEvents radSir As Ctl_ColorRadio
+    Friend WithEvents radHtu As Ctl_ColorRadio
+    Friend WithEvents radUri As Ctl_ColorRadio
+    Friend WithEvents radJyu As Ctl_ColorRadio
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Label5 As Label
+    Friend WithEvents chkUri As Ctl_ColorCheck
+    Friend WithEvents chkJyu As Ctl_ColorCheck
+    Friend WithEvents chkPrd As Ctl_ColorCheck
+    Friend WithEvents chkHtu As Ctl_ColorCheck
+    Friend WithEvents chkSir As Ctl_ColorCheck
+    Friend WithEvents chkSyukko As Ctl_ColorCheck
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents chkHyoji_HinNm As Ctl_ColorCheck
+    Friend WithEvents chkHyoji_TankaKin As Ctl_ColorCheck
+    Friend WithEvents chkHyoji_Sur As Ctl_ColorCheck
+    Friend WithEvents chkHyoji_LineNo As Ctl_ColorCheck
+    Friend WithEvents Label6 As Label
+    Friend WithEvents chkHyoji_HdTokSir As Ctl_ColorCheck
+    Friend WithEvents chkHyoji_LotNo As Ctl_ColorCheck
+End Class

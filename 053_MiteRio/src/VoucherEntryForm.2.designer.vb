@@ -1,0 +1,53 @@
+Partial Class VoucherEntryForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tlpFoot As TableLayoutPanel
+    Friend WithEvents btnOk As Button
+    Friend WithEvents btnCancel As Button
+    Friend WithEvents pnlTitle As Panel
+    Friend WithEvents pnl1 As Panel
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents grpTenkiKbn As GroupBox
+    Friend WithEvents grpDenku As GroupBox
+    Friend WithEvents grpKmk As GroupBox
+    Friend WithEvents pnlKmk As Panel
+    Friend WithEvents pnlTenkiKbn As Panel
+    Friend WithEvents Label3 As Label
+    Friend WithEvents lblBmnSiyo As Label
+    Friend WithEvents lblKaikeiSoftNm As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents lblTenkiKbn As Label
+    Friend WithEvents pnlDenku As Panel
+    Friend WithEvents lblDenkuRm As Label
+    Friend WithEvents lblGenkakeFl As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents lblDenBnrNm As Label
+    Friend WithEvents lblDenkuCd As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label16 As Label
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents lblKariHjo_Title As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents Label18 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents txtSikibetuFl As Ctl_GcColorText
+    Friend WithEvents DebitAccountCode As Ctl_GcColorText
+    Friend WithEvents txtDenpyoYmd As Ctl_GcColorText
+    Friend WithEvents txtKessan As Ctl_GcColorText
+    Friend WithEvents txtDenpyoNo As Ctl_GcColorText
+    Friend WithEvents chkKariHjoFl As Ctl_ColorCheck
+    Friend WithEvents txtKariZeiKbn As Ctl_GcColorText
+    Friend WithEvents txtKariBmn As Ctl_GcColorText
+    Friend WithEvents chkKariBmnFl As Ctl_ColorCheck
+    Friend WithEvents DebitAuxiliaryText As Ctl_GcColorText
+End Class

@@ -1,0 +1,56 @@
+Partial Class FRM_LS10_001
+    Inherits MiteRio.FRM_COM01_001
+
+    Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev
+    Friend WithEvents grpJoken1 As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlJoken1 As System.Windows.Forms.Panel
+    Friend WithEvents lblSimeType_Title As System.Windows.Forms.Label
+    Friend WithEvents grpJoken2 As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlJoken2 As System.Windows.Forms.Panel
+    Friend WithEvents pnlSetumei As System.Windows.Forms.Panel
+    Friend WithEvents lblSetumei As System.Windows.Forms.Label
+    Friend WithEvents grpKekka As System.Windows.Forms.GroupBox
+    Friend WithEvents pnlKekka_Btn As System.Windows.Forms.Panel
+    Friend WithEvents pnlKekka_Spd As System.Windows.Forms.Panel
+    Friend WithEvents btnNone As System.Windows.Forms.Button
+    Friend WithEvents btnAll As System.Windows.Forms.Button
+    Friend WithEvents spd1 As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spd1_Main As FarPoint.Win.Spread.SheetView
+    Friend WithEvents pnlSimeType As System.Windows.Forms.Panel
+    Friend WithEvents radSimeType_Tuki As Ctl_ColorRadio
+    Friend WithEvents radSimeType_Syuu As Ctl_ColorRadio
+    Friend WithEvents txtKariSimeYmd As MiteRio.Ctl_GcColorDate
+    Friend WithEvents lblKariSimeYmd_Title As System.Windows.Forms.Label
+    Friend WithEvents txtSimeYmd As MiteRio.Ctl_GcColorDate
+    Friend WithEvents lblSimeYmd_Title As System.Windows.Forms.Label
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents lblSihskRm_Fr As System.Windows.Forms.Label
+    Friend WithEvents txtSihskCd_Fr As MiteRio.Ctl_GcCdBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblSihskRm_To As System.Windows.Forms.Label
+    Friend WithEvents txtSihskCd_To As MiteRio.Ctl_GcCdBox
+    Friend WithEvents lblSirskBnrRm As System.Windows.Forms.Label
+    Friend WithEvents txtSirskBnr As MiteRio.Ctl_GcCdBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblTanRm As System.Windows.Forms.Label
+    Friend WithEvents txtTanCd As MiteRio.Ctl_GcCdBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents cboJigyou As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txtSirskKbn1 As MiteRio.Ctl_GcColorText
+    Friend WithEvents lblSirskKbn1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtSirskKbn5 As MiteRio.Ctl_GcColorText
+    Friend WithEvents lblSirskKbn5 As System.Windows.Forms.Label
+    Friend WithEvents txtSirskKbn4 As MiteRio.Ctl_GcColorText
+    Friend WithEvents lblSirskKbn4 As System.Windows.Forms.Label
+    Friend WithEvents txtSirskKbn3 As MiteRio.Ctl_GcColorText
+    Friend WithEvents lblSirskKbn3 As System.Windows.Forms.Label
+    Friend WithEvents txtSirskKbn2 As MiteRio.Ctl_GcColorText
+    Friend WithEvents lblSirskKbn2 As System.Windows.Forms.Label
+    Friend WithEvents btnSyousai As System.Windows.Forms.Button
+    Friend WithEvents btnSankou As System.Windows.Forms.Button
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents chkKaisyuOnly As MiteRio.Ctl_ColorCheck
+End Class

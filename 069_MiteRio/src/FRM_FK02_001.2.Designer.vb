@@ -1,0 +1,56 @@
+Partial Class FRM_FK02_001
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnSearch As Button
+    Friend WithEvents btnCancel As Button
+    Friend WithEvents btnOk As Button
+    Friend WithEvents txtAimai As Ctl_GcColorText
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+    Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents lblBassui1_Rm As System.Windows.Forms.Label
+    Friend WithEvents lblBassui1 As System.Windows.Forms.Label
+    Friend WithEvents txtBassui1_Cd As Ctl_GcCdBox
+    Friend WithEvents lblJigyou As System.Windows.Forms.Label
+    Friend WithEvents cboJigyou As Ctl_GcColorCombo
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents lblZaikoYou As System.Windows.Forms.Label
+    Friend WithEvents bgWorker As System.ComponentModel.BackgroundWorker
+    Friend WithEvents radBassuiCd As Ctl_ColorRadio
+    Friend WithEvents radBassuiKm As Ctl_ColorRadio
+    Friend WithEvents radBassuiNm As Ctl_ColorRadio
+    Friend WithEvents lblHinTaisyo As Label
+    Friend WithEvents btnMa As Button
+    Friend WithEvents btnHa As Button
+    Friend WithEvents btnYa As Button
+    Friend WithEvents btnNa As Button
+    Friend WithEvents btnRa As Button
+    Friend WithEvents btnTa As Button
+    Friend WithEvents btnWa As Button
+    Friend WithEvents btnSa As Button
+    Friend WithEvents btnKa As Button
+    Friend WithEvents btnAa As Button
+    Friend WithEvents pnlHinTaisyo As Panel
+    Friend WithEvents lblFukumu As Label
+    Friend WithEvents btnSearchF4 As System.Windows.Forms.Button
+    Friend WithEvents txtHinBnrCd3 As Ctl_GcCdBox
+    Friend WithEvents lblHinBnrNm3 As System.Windows.Forms.Label
+    Friend WithEvents txtHinBnrCd2 As Ctl_GcCdBox
+    Friend WithEvents lblHinBnrNm2 As System.Windows.Forms.Label
+    Friend WithEvents lblHinBnr As System.Windows.Forms.Label
+    Friend WithEvents txtHinBnrCd1 As Ctl_GcCdBox
+    Friend WithEvents lblHinBnrNm1 As System.Windows.Forms.Label
+    Friend WithEvents chkSiborikomi As Ctl_ColorCheck
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents btnAlphaA As Button
+    Friend WithEvents btnAlphaB As Button
+    Friend WithEvents btnAlphaC As Button
+    Friend WithEvents btnAlphaD As Button
+    Friend WithEvents btnAlphaE As Button
+    Friend WithEvents btnAlphaF As Button
+    Friend WithEvents btnAlphaG As Button
+    Friend WithEvents btnAlphaH As Button
+    Friend WithEvents btnAlphaI As Button
+    Friend WithEvents btnAlphaJ As Button
+End Class

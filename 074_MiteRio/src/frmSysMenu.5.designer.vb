@@ -1,0 +1,50 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents stsBottom As StatusStrip
+    Friend WithEvents stlblTanmatu As ToolStripStatusLabel
+    Friend WithEvents bgWorker As System.ComponentModel.BackgroundWorker
+    Friend WithEvents ContextMenuStrip1 As ContextMenuStrip
+    Friend WithEvents デザインから削除ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 前へ移動ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 後ろへ移動ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 処理会社CToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents menuItemKaisya As ToolStripMenuItem
+    Friend WithEvents menuItemInsKaisya As ToolStripMenuItem
+    Friend WithEvents menuItemDelKaisya As ToolStripMenuItem
+    Friend WithEvents その他SToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents menuItemAutoUpdate As ToolStripMenuItem
+    Friend WithEvents menuItemTanmatu As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents 帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents 売上管理帳票ToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU30 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU31 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU11 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU14 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU20 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU21 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU19 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU07 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU08 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU61 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU43 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU52 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU51 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU41 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU22 As ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU42 As ToolStripMenuItem
+    Friend WithEvents menuMain As MenuStrip
+    Friend WithEvents pnlInfo As Panel
+    Friend WithEvents pnlDoc As Panel
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents pnlInfoMain As Panel
+    Friend WithEvents TabTyouhyou As TabControl
+    Friend WithEvents TabPageTyohyoUri As TabPage
+    Friend WithEvents LinkUriDoc21 As LinkLabel
+    Friend WithEvents LinkUriDoc09 As LinkLabel
+    Friend WithEvents LinkUriDoc20 As LinkLabel
+    Friend WithEvents LinkUriDoc19 As LinkLabel
+    Friend WithEvents LinkUriDoc18 As LinkLabel
+End Class

@@ -1,0 +1,10 @@
+Option Strict Off
+Option Explicit On
+
+Imports GrapeCity.Win.Editors
+Imports FarPoint.Win.Spread
+
+Partial Public Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStrip_LU03 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU06 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU01 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LU02 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip_LS01 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS03 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS04 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS21 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip_LS30 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS31 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS33 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS34 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ01 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStrip_LZ11 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ12 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ21 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ31 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ14 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents マニュアルToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_GyomuManual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_SousaManual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents tabMenu As TabControl
+    Friend WithEvents TabPageUri As TabPage
+    Friend WithEvents Button25 As Button
+    Friend WithEvents Button8 As Button
+    Friend WithEvents Button11 As Button
+    Friend WithEvents Button14 As Button
+    Friend WithEvents Button6 As Button
+    Friend WithEvents Button10 As Button
+    Friend WithEvents Button12 As Button
+    Friend WithEvents btnUriDoc As Button
+    Friend WithEvents Button7 As Button
+    Friend WithEvents Button9 As Button
+    Friend WithEvents Button18 As Button
+    Friend WithEvents TabPageSir As TabPage
+    Friend WithEvents btnSirDoc As Button
+    Friend WithEvents Button1 As Button
+    Friend WithEvents Button19 As Button
+    Friend WithEvents Button3 As Button
+    Friend WithEvents Button4 As Button
+    Friend WithEvents Button5 As Button
+    Friend WithEvents TabPageZai As TabPage
+End Class

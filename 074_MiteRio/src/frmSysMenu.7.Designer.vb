@@ -1,0 +1,53 @@
+Partial Class frmSysMenu
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TabPageRireki As System.Windows.Forms.TabPage
+    Friend WithEvents Button2 As Button
+    Friend WithEvents Button78 As Button
+    Friend WithEvents Button79 As Button
+    Friend WithEvents Button80 As Button
+    Friend WithEvents Button81 As Button
+    Friend WithEvents Button82 As Button
+    Friend WithEvents Button83 As Button
+    Friend WithEvents Button84 As Button
+    Friend WithEvents Button85 As Button
+    Friend WithEvents Button86 As Button
+    Friend WithEvents Button87 As Button
+    Friend WithEvents Button88 As Button
+    Friend WithEvents Button89 As Button
+    Friend WithEvents Button90 As Button
+    Friend WithEvents pnlMenu As Panel
+    Friend WithEvents pnlflowMenu As FlowLayoutPanel
+    Friend WithEvents btnMenuUri As Button
+    Friend WithEvents btnMenuSir As Button
+    Friend WithEvents btnMenuZai As Button
+    Friend WithEvents btnMenuKai As Button
+    Friend WithEvents btnMenuMst As Button
+    Friend WithEvents btnMenuRireki As Button
+    Friend WithEvents btnMenuSys As Button
+    Friend WithEvents pnlfoot As Panel
+    Friend WithEvents btnEnd As Button
+    Friend WithEvents pnlTitle As Panel
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents lblCloudMsg As Label
+    Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
+    Friend WithEvents Label1 As Label
+    Friend WithEvents ToolStrip_LU33 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS43 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LS41 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip_LZ62 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UriDocLink22 As LinkLabel
+    Friend WithEvents SirDocLink10 As LinkLabel
+    Friend WithEvents SirDocLink9 As LinkLabel
+    Friend WithEvents ZaiDocLink6 As LinkLabel
+    Friend WithEvents Button20 As Button
+    Friend WithEvents Button21 As Button
+    Friend WithEvents ToolStripMenuItem_LornefenSupport As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents Button39 As Button
+    Friend WithEvents Button23 As Button
+End Class

@@ -1,0 +1,51 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FRM_COM01_Preview
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
+    'Windows フォーム デザイナーを使用して変更できます。  
+    'コード エディターを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FRM_COM01_Preview))
+        Me.ViewerControl1 = New AdvanceSoftware.VBReport.ViewerControl()
+        Me.SuspendLayout()
+        '
+        'ViewerControl1
+        '
+        Me.ViewerControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.ViewerControl1.Location = New System.Drawing.Point(0, 0)
+        Me.ViewerControl1.MinimumSize = New System.Drawing.Size(64, 64)
+        Me.ViewerControl1.Name = "ViewerControl1"
+        Me.ViewerControl1.Size = New System.Drawing.Size(634, 266)
+        Me.ViewerControl1.TabIndex = 0
+        '
+        'FRM_COM01_Preview
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(634, 266)
+        Me.Controls.Add(Me.ViewerControl1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "FRM_COM01_Preview"
+        Me.Text = "FRM_COM01_Preview"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents ViewerControl1 As AdvanceSoftware.VBReport.ViewerControl
+End Class

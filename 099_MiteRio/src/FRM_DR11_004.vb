@@ -1,0 +1,14 @@
+Public Class FRM_DR11_004
+    Private Sub FRM_DR11_004_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Me.Text = "売上参照－船名等"
+
+        ' Read once at Load; set g_sVessel before showing this dialog.
+        lblMemo.Text = g_sVessel
+    End Sub
+
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+        '閉じる
+        Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class OperationSettingsForm
+    Inherits CommonFormBase
+
+End Class

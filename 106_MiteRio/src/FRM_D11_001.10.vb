@@ -1,0 +1,1010 @@
+Option Explicit On
+Option Strict On
+
+Imports FarPoint.Win.Spread
+Imports FarPoint.Win.Spread.CellType
+
+Partial Public Class FRM_D11_001
+    Inherits FRM_COM01_001
+
+#Region "定数定義"
+    '2015/01/06
+#End Region
+
+#Region "メンバー変数（当フォーム内のみで使用するもの）"
+    '--------------------------------------------------------------------------------
+    ' スプレッド項目情報
+    '   [補足]
+    '       スプレッドを使用する場合、スプレッドへのデータセット処理、スプレッドに
+    '       セットされたデータの取得処理、スプレッドに設定されているコンボボックスの
+    '       情報取得処理など、スプレッドに関する処理は原則、下記で定義する変数情報
+    '       を元に行います。その為、スプレッドに関する処理を行う場合、まずは下記
+    '       変数に各セルの情報を設定して下さい。
+    '--------------------------------------------------------------------------------
+#End Region
+
+#Region "フォームコントロールのプロパティに関する処理"
+    ''' <summary>
+    ''' NumberBoxの最大値、最小値等のプロパティをセットする
+    ''' </summary>
+    Private Sub SetNrmCtlProperty()
+
+        With txtJyuNo
+            ' The order number uses the DenNo character set, limited to 9 characters.
+            .Format = FK01.gusrEditerCharSet_DenNo.Format
+            .ImeMode = FK01.gusrEditerCharSet_DenNo.ImeMode
+            .MaxLength = 9
+        End With
+        With txtTokskCd
+            ' The customer code and the delivery-destination code share the MstCd character set
+            ' and the same 14-character limit.
+            .Format = FK01.gusrEditerCharSet_MstCd.Format
+            .ImeMode = FK01.gusrEditerCharSet_MstCd.ImeMode
+            .MaxLength = 14
+        End With
+        txtTokskNm1.MaxLength = 100
+        txtTokskNm2.MaxLength = 100
+        With txtDenYmd
+            ' The date bounds are given as strings. The same 1901/01/01 to 2999/12/31 range is set
+            ' on all four date boxes.
+            .orgMinValue = "1901/01/01"
+            .orgMaxValue = "2999/12/31"
+        End With
+        With txtSimeYmd
+            .orgMinValue = "1901/01/01"
+            .orgMaxValue = "2999/12/31"
+        End With
+        With txtHaitYmd
+            .orgMinValue = "1901/01/01"
+            .orgMaxValue = "2999/12/31"
+        End With
+        txtTanCd.MaxLength = 4
+        txtGotantou.MaxLength = 100
+        '納品書送付先
+        With txtNounyuCd
+            .Format = FK01.gusrEditerCharSet_MstCd.Format
+            .ImeMode = FK01.gusrEditerCharSet_MstCd.ImeMode
+            .MaxLength = 14
+        End With
+        txtNounyuNm1.MaxLength = 100
+        txtNounyuNm2.MaxLength = 100
+        txtPostNo.MaxLength = 8
+        txtAdr1.MaxLength = 100
+        txtAdr2.MaxLength = 100
+        txtAdr3.MaxLength = 100
+        txtAdr4.MaxLength = 100
+        txtTelNo.MaxLength = 20
+        txtFaxNo.MaxLength = 20
+        txtNounyuGotantou.MaxLength = 100
+        txtTikuCd.MaxLength = 4
+        txtTokskTno.MaxLength = 60
+        txtKenmei.MaxLength = 40
+        '2015/01/06
+        With txtRate
+            .orgMinValue = 0
+            .orgMaxValue = 9999.9999D
+            ' Four integer digits and four decimals match the maximum of 9999.9999. The minimum of
+            ' 0 keeps the rate from being negative.
+            .SetInputFields(4, 4, "")
+            .SetDisplayFields(4, ",")
+        End With
+        txtTekiCd.MaxLength = 7
+        txtTekiNm1.MaxLength = 20
+        txtTekiNm2.MaxLength = 20
+        With txtZeiSum
+            ' ±99,999,999,999 fits the 11 integer digits allowed by SetInputFields(11, 0) and
+            ' matches the styKin range in the grid.
+            .orgMinValue = -99999999999
+            .orgMaxValue = 99999999999
+            .SetInputFields(11, 0, "")
+            .SetDisplayFields(0, ",")
+        End With
+        With txtNebiki
+            .orgMinValue = -99999999999
+            .orgMaxValue = 99999999999
+            .SetInputFields(11, 0, "")
+            .SetDisplayFields(0, ",")
+            ' With ValueSign Negative, InputMan holds the entered value as negative. Typing 500
+            ' gives -500.
+            .ValueSign = GrapeCity.Win.Editors.ValueSignControl.Negative
+        End With
+        With txtEditorYmd
+            .orgMinValue = "1901/01/01"
+            .orgMaxValue = "2999/12/31"
+        End With
+        Me.InitChildCtrlAllowDrop(grpKey)
+        Me.InitChildCtrlAllowDrop(grpHd)
+    End Sub
+
+    ''' <summary>
+    ''' コンボボックスに項目を設定する
+    ''' </summary>
+    ''' <param name="PO_ErrMsg">エラーメッセージ（エラーの場合のみ）</param>
+    ''' <returns>0：処理終了、0以外：エラー</returns>
+    Private Function SetStaticCombo(ByRef PO_ErrMsg As String) As Integer
+
+        ' This stays -255 unless every step completes. Nonzero means error, and PO_ErrMsg then
+        ' carries the message.
+        Dim RtnSts As Integer = -255
+
+        Try
+
+            PO_ErrMsg = ""
+
+            '税処理区分
+            With cboTaxProcFl
+                ' Clearing first keeps a repeated call from duplicating the items.
+                .Items.Clear()
+                ' Items are added in the order whose indices SetSelectedIndex_CboTaxProcFl
+                ' hard-codes: 0 SeiqSoto, 1 DenSoto, 2 DenUti, 3 Nasi. Reordering or inserting an
+                ' item here requires changing that method too.
+                .AddList("請求時外税", FKDef.genmTaxProcFl.SeiqSoto)
+                .AddList("伝票毎外税", FKDef.genmTaxProcFl.DenSoto)
+                .AddList("伝票毎内税", FKDef.genmTaxProcFl.DenUti)
+                .AddList("税計算なし", FKDef.genmTaxProcFl.Nasi)
+            End With
+
+            With cboVesselNameTitle
+                .Items.Clear()
+                .AddList("Vessel Name", enmCboVesselNameTitleLstIdx.VesselName)
+                .AddList("Tracking Number", enmCboVesselNameTitleLstIdx.TrackingNumber)
+            End With
+
+            RtnSts = 0
+
+        Catch ex As Exception
+            ' Frame 0 is the current method, so the message ends with the name of this class and
+            ' this method.
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+        End Try
+
+        Return RtnSts
+    End Function
+
+    Private Sub SetSelectedIndex_CboTaxProcFl(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl)
+        Select Case PI_TaxProcFl
+            Case FKDef.genmTaxProcFl.SeiqSoto
+                cboTaxProcFl.SelectedIndex = 0
+            Case FKDef.genmTaxProcFl.DenSoto
+                cboTaxProcFl.SelectedIndex = 1
+            Case FKDef.genmTaxProcFl.DenUti
+                cboTaxProcFl.SelectedIndex = 2
+            Case Else
+                ' Any value other than the first three falls through to index 3 (税計算なし), including
+                ' a value that is not a defined enum member.
+                cboTaxProcFl.SelectedIndex = 3
+        End Select
+    End Sub
+
+#End Region
+
+#Region "スプレッドに関する処理"
+    ''' <summary>
+    ''' セルの入力規則を定義
+    ''' </summary>
+    ''' <param name="PO_ErrMsg">エラーメッセージ（エラーの場合のみ）</param>
+    ''' <returns>0：処理終了、0以外：エラー</returns>
+    ''' 
+    Private Function SpdMakeNamedStyle(ByRef PO_ErrMsg As String) As Integer
+
+        Dim RtnSts As Integer = -255
+
+        Try
+
+            PO_ErrMsg = ""
+
+            ' Each call stops the chain with Exit Try on a nonzero result. RtnSts stays -255,
+            ' PO_ErrMsg keeps the text SpdComm set, and later styles are not registered.
+            If SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg, False, CellHorizontalAlignment.Center, CellVerticalAlignment.Center) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg, 255, True, CellHorizontalAlignment.Left, CellVerticalAlignment.Center) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_MID, PO_ErrMsg, 255, True, CellHorizontalAlignment.Center, CellVerticalAlignment.Center) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_RIGHT, PO_ErrMsg, 255, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg, DateTimeFormat.ShortDate, True, CellHorizontalAlignment.Center, CellVerticalAlignment.Center) <> 0 Then Exit Try
+            ' Amount styles accept ±99,999,999,999, which is 11 digits with no decimals. This is
+            ' the same range as the txtZeiSum and txtNebiki header boxes.
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_KIN, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            ' This differs from styNum only in one boolean and LeadingZero.No. GYOU_NO and SURYO
+            ' use it, and both start new rows at 0.
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER_HIDE_ZERO, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, False, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.No) <> 0 Then Exit Try
+            ' Quantity and weight styles are narrower, at ±9,999,999. Their decimal places come
+            ' from gKetaSUR_SYOSU_DISP and gKetaJUR_SYOSU_DISP.
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            '2015/01/06
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GAI_TANKA, gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GAI_KIN, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GENKA, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GEN_TANKA, gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 Then Exit Try
+
+            RtnSts = 0
+
+        Catch ex As Exception
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+        End Try
+
+        Return RtnSts
+    End Function
+
+    ''' <summary>
+    ''' スプレッド項目情報のセット
+    ''' </summary>
+    ''' <param name="PO_ErrMsg">エラーメッセージ</param>
+    ''' <returns>0：正常終了 -255：その他エラー</returns>
+    Private Function SetSpdInfo(ByRef PO_ErrMsg As String) As Integer
+
+        Dim RtnSts As Integer
+
+        Dim p_Fld As Integer
+
+        Dim p_RetuPos, p_DanPos As Integer
+
+        Try
+
+            PO_ErrMsg = ""
+
+            ' RtnSts is declared without an initializer, so it starts at 0. Setting -255 here,
+            ' before any step can fail, makes every early exit report an error.
+            RtnSts = -255
+
+            With m_SpdInfo
+
+                '段数
+                .DanSuu = 2
+
+                '列数
+                .ColCnt_Dsp = 0
+                .ColCnt_All = 0
+
+                '単項目セル数
+                .FldCnt_Dsp = 33    '表示する項目数（単項目見出し項目数ではないのに注意！）
+                ' FldCnt_All is taken from the enum value PROC_END, and the ReDim sizes Fld as 0
+                ' to PROC_END - 1, so fldId values are used directly as array indices. The enum
+                ' must therefore stay contiguous from 0, with PROC_END last and not a field
+                ' itself.
+                .FldCnt_All = fldId.PROC_END '見出し単項目数を含めたスプレッド上の項目数
+
+                ReDim .Fld(.FldCnt_All - 1)
+
+                '空白セルのスタイル名
+                .BlankCellStyleNm = C_STYLENAME_TEXT
+
+                '新規行挿入時の空白セルの値
+                .BlankCellValue = ""
+
+            End With
+
+            '----------------------------------------------------------------------
+            '単項目セルの情報設定
+            '----------------------------------------------------------------------
+            For p_Fld = 0 To fldId.GENKA_KEI
+
+                ' This loop covers fldId values 0 through GENKA_KEI, the displayed fields. The
+                ' second loop covers CAP_SIIRE_TANKA through PROC_END - 1. An enum value outside
+                ' both ranges is never initialized here. A value inside a range but without its
+                ' own Case branch stops setup through Case Else.
+                With m_SpdInfo.Fld(p_Fld)
+
+                    .Initialize()
+
+                    ' The field name is the enum member's name, so renaming a fldId member changes
+                    ' Nm as well.
+                    .Nm = CType(p_Fld, fldId).ToString     '項目名
+                    .IsDisp = True                          '表示項目かどうか
+                    .IsSkip = False                         'スキップ対象項目かどうか
+                    ' Displayed fields default to not editable on the new-input row. Only
+                    ' NOUHIN_BEYESSEL, URIKAKE_CD, SIIRESAKI_CD, SIIRESAKI_NM1, SIIRESAKI_KBN and
+                    ' SIIRE_TENKAI_CHK override this.
+                    .CanEditAsNewRow = False                '新規入力行を編集できるかどうか
+
+                    Select Case p_Fld
+
+                        Case fldId.CHK
+
+                            ' RowSpan 2 makes the check box fill both tiers of column 0, so no
+                            ' other field may be placed at column 0, tier 1.
+                            .Retu = 0
+                            .Dan = 0
+                            .RowSpan = 2
+                            .IsSkip = True
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_CHK
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = False
+
+                        Case fldId.DENSYU
+
+                            .Retu = 1
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT_RIGHT
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.GYOU_NO
+
+                            .Retu = 1
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0
+
+
+                        Case fldId.NOUHIN_BEYESSEL     'Vessel
+                            .Retu = 2
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+                            .CanEditAsNewRow = True
+
+                        Case fldId.URIKAKE_CD           'Tracking Number
+                            .Retu = 3
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+                            .CanEditAsNewRow = True
+
+                        Case fldId.URIKAKE_NM1
+                            .Retu = 3
+                            .Dan = 1
+                            ' Spanning columns 3 and 4 on tier 1 takes column 4, tier 1, which is
+                            ' why URIKAKE_NM2 uses only column 4, tier 0.
+                            .ColSpan = 2
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+                        Case fldId.URIKAKE_NM2
+                            .Retu = 4
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+                        Case fldId.URIAGE_CD        'Color
+                            .Retu = 5
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+                        Case fldId.URIAGE_NM1
+                            .Retu = 5
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.URIAGE_NM2
+                            .Retu = 6
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.SURYO            'Size
+                            .Retu = 6
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0
+
+                        Case fldId.DATE_NOUHIN
+                            .Retu = 7
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_YMD
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.HIN_CD           'Unit cost
+                            .Retu = 8
+                            .Dan = 0
+
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT_MID
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+
+                        Case fldId.HIN_NM1          'Total cost(US$)
+                            .Retu = 8
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT_MID
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+
+                        Case fldId.TANKA            'Total cost(JPY)
+                            .Retu = 9
+                            .Dan = 0
+
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.KIN              'Total Tanka(US$) FK04 2019/06/11 Modified
+                            .Retu = 9
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.INVOICE          'Total Kingaku(US$) FK04 2019/06/11 Modified
+                            .Retu = 10
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_JUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.JUCYU_NO
+                            .Retu = 11
+                            .Dan = 0
+
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.JUCYU_GYO_NO 'Kansyo Paid Rate
+                            ' Layout comes from Retu and Dan, not from enum order. JUCYU_GYO_NO
+                            ' sits under INVOICE at column 10, while JUCYU_NO is at column 11.
+                            ' Each (Retu, Dan) pair must belong to exactly one field.
+                            .Retu = 10
+                            .Dan = 1
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_SUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+                        Case fldId.SIRIRE_NO
+                            .Retu = 11
+                            .Dan = 1
+
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.GAIKA_TANKA      '2015/01/06
+                            .Retu = 12
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_GAI_TANKA
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.GAIKA_KIN        '2015/01/06
+                            .Retu = 12
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_GAI_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.GENKA_TANKA      '2015/01/06
+                            .Retu = 13
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_GEN_TANKA
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.GENKA_KIN        '2015/01/06
+                            .Retu = 14
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_GENKA
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.ARARI_TANKA   '2015/01/06
+                            .Retu = 13
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TANKA
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.ARARI_KIN        '2015/01/06
+                            .Retu = 14
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.SIIRESAKI_CD  '仕入先コード
+                            .Retu = 15
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+                            .CanEditAsNewRow = True
+
+                        Case fldId.SIIRESAKI_NM1 '仕入先名１
+                            .Retu = 15
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+                            .CanEditAsNewRow = True
+
+                        Case fldId.SIIRESAKI_KBN  '仕入区分
+                            .Retu = 16
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_CHK
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = False
+                            .CanEditAsNewRow = True
+
+                        Case fldId.SIIRE_TENKAI_CHK
+                            .Retu = 17
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_CHK
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = False
+                            .CanEditAsNewRow = True
+
+                        Case fldId.SIIRE_TENKAI_CD
+                            .Retu = 17
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.ARARI_KEI
+                            .Retu = 18
+                            .Dan = 0
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.GENKA_KEI
+                            .Retu = 18
+                            .Dan = 1
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case Else
+
+                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" &
+                                vbCrLf & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+                            ' Exit Try leaves RtnSts at -255 and m_SpdInfo only partly filled.
+                            ' Fields before the mismatch are set; later ones are not.
+                            Exit Try
+
+                    End Select
+
+                    'スプレッドの列数（最大値）をセット
+                    If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
+                        ' ColCnt_Dsp ends as the largest Retu + ColSpan over all displayed fields.
+                        ' For example, URIKAKE_NM1 at column 3 spanning 2 reaches 5. ColCnt_All is
+                        ' kept equal to it here and only grows further in the hidden-field loop.
+                        m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
+                        m_SpdInfo.ColCnt_All = .Retu + .ColSpan
+                    End If
+
+                End With
+
+            Next p_Fld
+
+            '----------------------------------------------------------------------
+            '単項目見出し項目（仮想）の情報設定
+            '----------------------------------------------------------------------
+            p_RetuPos = m_SpdInfo.ColCnt_Dsp
+            ' Starting at -1 lets the first increment put the first hidden field on tier 0 of
+            ' column p_RetuPos without advancing the column.
+            p_DanPos = -1
+            ' Hidden fields are packed two per column to the right of the displayed area, tier 0
+            ' first and then tier 1. For example, with ColCnt_Dsp at 19, the first five land at
+            ' (19,0), (19,1), (20,0), (20,1) and (21,0), and ColCnt_All ends at 22. Placement
+            ' follows enum order, so reordering the enum moves these cells.
+            For p_Fld = fldId.CAP_SIIRE_TANKA To fldId.PROC_END - 1
+                p_DanPos += 1   '段位置をインクリメント
+                If p_DanPos > 1 Then
+                    p_DanPos = 0
+                    p_RetuPos += 1  '列位置をインクリメント
+                End If
+                With m_SpdInfo.Fld(p_Fld)
+
+                    .Initialize()
+
+                    .Nm = CType(p_Fld, fldId).ToString     '項目名
+
+                    .Retu = p_RetuPos   '列
+                    .Dan = p_DanPos     '段
+
+                    .IsDisp = False     '表示項目かどうか
+                    .IsSkip = True      'スキップ対象項目かどうか
+                    .CanEditAsNewRow = False                '新規入力行を編集できるかどうか
+
+                    Select Case p_Fld
+
+                        Case fldId.CAP_SIIRE_IRISU_SURYO
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0
+
+                        Case fldId.CAP_SIIRE_DEN_ROW
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = -1
+
+                        Case fldId.CAP_SIIRE_DEN_ROW_EDA_NO
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0
+
+                        Case fldId.CAP_SIIRE_EDIT_FLAG
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0
+
+                        Case fldId.CAP_SIIRE_JUTYU_NO
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.CAP_SIIRE_JUTYU_GYO_NO
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.CAP_SIIRE_SIRIRE_NO
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.CAP_SIIRE_ZEI_KBN
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0
+
+                        Case fldId.CAP_SIIRE_KIN_SYOHI_ZEI_RIT_KBN
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = FKDef.genmZeiRitKbn.Common
+
+                        Case fldId.CAP_SIIRE_KIN_SYOHI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_KIN_SYOHI_ZEINUKI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_SYUKKA_FLAG
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = FKDef.genmSyukkaFl.Mi
+
+                        Case fldId.CAP_SIIRE_DATA_SAKUSEI_KBN
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0
+
+                        Case fldId.CAP_SIIRE_SURYO_KEI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_SUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_JURYO_KEI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_JUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_KINGAKU_KEI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_SURYO_KEI_ZEI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_SUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_JURYO_KEI_ZEI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_JUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_KINGAKU_KEI_ZEI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_KIN
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_DENPYO_NO
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.CAP_SIIRE_LOT_FLAG
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = FKDef.genmLotFl.Normal
+
+                        Case fldId.CAP_SIIRE_ARARI_RITU
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_JUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_ARARI_SURYO
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_SUR
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_ZAIKO_YOHI
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
+
+                        Case fldId.CAP_SIIRE_GENKA_HOU
+
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_INTEGER
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
+
+                        Case fldId.CAP_SIIRE_GAIKA_TANKA
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TANKA
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+                        Case fldId.CAP_SIIRE_GENKA_TANKA
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TANKA
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+                        Case fldId.CAP_SIIRE_ARARI_TANKA
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TANKA
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = 0D
+
+                        Case fldId.CAP_SIIRE_TANKA
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.CAP_SIIRE_KEY
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case fldId.KBN_BIKOU    '区分備考
+                            '表示項目属性（データ入力セル属性）
+                            .CellStyleNm = C_STYLENAME_TEXT
+
+                            '新規行挿入時のセルの値
+                            .ValueAsNewRow = ""
+
+                        Case Else
+
+                            PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" &
+                                vbCrLf & "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
+                            Exit Try
+
+                    End Select
+
+                    'スプレッドの列数（最大値）をセット
+                    If .Retu + 1 > m_SpdInfo.ColCnt_All Then
+                        ' Hidden fields are counted as one column wide, so ColCnt_All ends as the
+                        ' last hidden column + 1.
+                        m_SpdInfo.ColCnt_All = .Retu + 1
+                    End If
+
+                End With
+
+            Next p_Fld
+
+            RtnSts = 0
+
+        Catch ex As Exception
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+        End Try
+
+        Return RtnSts
+
+    End Function
+#End Region
+
+#Region "ショートカットキーの設定"
+    ''' <summary>
+    ''' Returns 0 on success. On an exception it returns -255, with the message and method name in
+    ''' PO_ErrMsg.
+    ''' </summary>
+    Private Function SetShortcutsAll(ByRef PO_ErrMsg As String) As Integer
+
+        Dim RtnSts As Integer = -255
+        Dim h_cname As New List(Of String)
+
+        Try
+
+            PO_ErrMsg = ""
+
+            'F1 に 議事録ボタン設定を外す
+            '1.1 2020/04/17
+            h_cname.Clear()
+            ' This is the only control name passed, together with False as the last argument of
+            ' SetShortcuts.
+            h_cname.Add("cboEditor_Bikou")
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, h_cname.ToArray, False)
+
+            RtnSts = 0
+
+        Catch ex As Exception
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
+        End Try
+
+        Return RtnSts
+    End Function
+#End Region
+
+End Class

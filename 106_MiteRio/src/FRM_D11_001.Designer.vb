@@ -1,0 +1,2831 @@
+Partial Class FRM_D11_001
+    Inherits MiteRio.FRM_COM01_001
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim FpCellType1 As FarPoint.Win.Spread.CellType.CheckBoxCellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType()
+        Dim FpCellType2 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType3 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType4 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType5 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType6 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType7 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType8 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType9 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType10 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType11 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim FpCellType12 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim FpCellType13 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim FpCellType14 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType15 As FarPoint.Win.Spread.CellType.CheckBoxCellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType()
+        Dim FpCellType16 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim FpCellType17 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType18 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType19 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType20 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType21 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType22 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType23 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType24 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType25 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim FpCellType26 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType27 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim FpCellType28 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType29 As FarPoint.Win.Spread.CellType.CheckBoxCellType = New FarPoint.Win.Spread.CellType.CheckBoxCellType()
+        Dim FpCellType30 As FarPoint.Win.Spread.CellType.TextCellType = New FarPoint.Win.Spread.CellType.TextCellType()
+        Dim FpCellType31 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FRM_D11_001))
+        Me.Ani_ProgressRev1 = New MiteRio.Ani_ProgressRev()
+        Me.grpKey = New System.Windows.Forms.GroupBox()
+        Me.pnlKey = New System.Windows.Forms.Panel()
+        Me.lblDenpyoSyu = New System.Windows.Forms.Label()
+        Me.txtJyuNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton11 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblJyuNo_Title = New System.Windows.Forms.Label()
+        Me.txtTokskNm2 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtTokskNm1 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.cboTaxProcFl = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.txtTokskCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton3 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblZeiKbn_Title = New System.Windows.Forms.Label()
+        Me.lblToksk_Title = New System.Windows.Forms.Label()
+        Me.txtDenNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton1 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblDenNo_Title = New System.Windows.Forms.Label()
+        Me.grpHd = New System.Windows.Forms.GroupBox()
+        Me.pnlHd = New System.Windows.Forms.Panel()
+        Me.pnlHdLine_10 = New System.Windows.Forms.Panel()
+        Me.lblMemo = New System.Windows.Forms.Label()
+        Me.btnMemo = New System.Windows.Forms.Button()
+        Me.txtTekiNm2 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtTekiNm1 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblTekiyou_Title = New System.Windows.Forms.Label()
+        Me.txtTekiCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton6 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.pnlHdLine_9 = New System.Windows.Forms.Panel()
+        Me.lblVessel = New System.Windows.Forms.Label()
+        Me.lblShipVia_Title = New System.Windows.Forms.Label()
+        Me.lblShipVia = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.btnVessel = New System.Windows.Forms.Button()
+        Me.lblTuka_Title = New System.Windows.Forms.Label()
+        Me.cboVesselNameTitle = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.lblRate_Tani = New System.Windows.Forms.Label()
+        Me.btnShipVia = New System.Windows.Forms.Button()
+        Me.cboTuka = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.lblRate_Title = New System.Windows.Forms.Label()
+        Me.txtRate = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.pnlHdLine_8 = New System.Windows.Forms.Panel()
+        Me.txtTokskTno = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblGenkakeFl_Title = New System.Windows.Forms.Label()
+        Me.pnlGenkakeFl = New System.Windows.Forms.Panel()
+        Me.radGenkakeFl_Mae = New MiteRio.Ctl_ColorRadio()
+        Me.radGenkakeFl_Cash = New MiteRio.Ctl_ColorRadio()
+        Me.radGenkakeFl_Kake = New MiteRio.Ctl_ColorRadio()
+        Me.txtKenmei = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblTokskTno_Title = New System.Windows.Forms.Label()
+        Me.lblKenmei_Title = New System.Windows.Forms.Label()
+        Me.pnlHdLine_6 = New System.Windows.Forms.Panel()
+        Me.lblNounyuGotantou_Sama = New System.Windows.Forms.Label()
+        Me.txtAdr3 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtNounyuGotantou = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtAdr4 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblNounyuGotantou_Title = New System.Windows.Forms.Label()
+        Me.pnlHdLine_4 = New System.Windows.Forms.Panel()
+        Me.txtPostNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtAdr2 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtAdr1 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblAdr_Title = New System.Windows.Forms.Label()
+        Me.pnlHdLine_3 = New System.Windows.Forms.Panel()
+        Me.txtFaxNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtNounyuNm2 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtTelNo = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.txtNounyuNm1 = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblTelFaxNo_Title = New System.Windows.Forms.Label()
+        Me.txtNounyuCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton5 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblNounyu_Title = New System.Windows.Forms.Label()
+        Me.pnlHdLine_2 = New System.Windows.Forms.Panel()
+        Me.lblGotantou_Sama = New System.Windows.Forms.Label()
+        Me.lblJigyouRm = New System.Windows.Forms.Label()
+        Me.txtGotantou = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.lblJigyou_Title = New System.Windows.Forms.Label()
+        Me.lblGotantou_Title = New System.Windows.Forms.Label()
+        Me.txtTanCd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton4 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblTanRm = New System.Windows.Forms.Label()
+        Me.lblTanto_Title = New System.Windows.Forms.Label()
+        Me.pnlHdLine_1 = New System.Windows.Forms.Panel()
+        Me.txtHaitYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.lblTikuNm = New System.Windows.Forms.Label()
+        Me.lblHaitYmd = New System.Windows.Forms.Label()
+        Me.lblTiku_Title = New System.Windows.Forms.Label()
+        Me.txtTikuCd = New MiteRio.Ctl_GcCdBox(Me.components)
+        Me.chkKeijoFl = New MiteRio.Ctl_ColorCheck()
+        Me.txtSimeYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.lblSimeYmd_Title = New System.Windows.Forms.Label()
+        Me.txtDenYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.lblDenYmd_Title = New System.Windows.Forms.Label()
+        Me.pnlSokuden = New System.Windows.Forms.Panel()
+        Me.chkSokuden_NhnLst = New MiteRio.Ctl_ColorCheck()
+        Me.pnlSetumei = New System.Windows.Forms.Panel()
+        Me.lblSetumei = New System.Windows.Forms.Label()
+        Me.grpBd = New System.Windows.Forms.GroupBox()
+        Me.pnlBd_Spd = New System.Windows.Forms.Panel()
+        Me.cboEditor_TankaFl = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_Bikou = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_Kazei = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.txtEditorStr_Cd = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton7 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.cboEditor_Tani = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_Hinsyu = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboEditor_Denku = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.txtEditorYmd = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.txtEditorNum = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.DropDownButton9 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.txtEditorStr_Nm = New MiteRio.Ctl_GcColorText(Me.components)
+        Me.DropDownButton8 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.spd1 = New FarPoint.Win.Spread.FpSpread()
+        Me.spd1_Main = New FarPoint.Win.Spread.SheetView()
+        Me.pnlBd_Total = New System.Windows.Forms.Panel()
+        Me.lblZeiOffGokeiKin = New System.Windows.Forms.Label()
+        Me.lblZeiOffGokeiKin_Title = New System.Windows.Forms.Label()
+        Me.txtNebiki = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.DropDownButton2 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblNebiki_Title = New System.Windows.Forms.Label()
+        Me.txtZeiSum = New MiteRio.Ctl_GcColorNum(Me.components)
+        Me.DropDownButton10 = New GrapeCity.Win.Editors.DropDownButton()
+        Me.lblGokeiGaika = New System.Windows.Forms.Label()
+        Me.lblGokeiKin = New System.Windows.Forms.Label()
+        Me.lblGokeiGaika_Title = New System.Windows.Forms.Label()
+        Me.lblGokeiKin_Title = New System.Windows.Forms.Label()
+        Me.lblZeiSum_Title = New System.Windows.Forms.Label()
+        Me.lblInpKinSum = New System.Windows.Forms.Label()
+        Me.lblInpKinSum_Title = New System.Windows.Forms.Label()
+        Me.lblArariRitu = New System.Windows.Forms.Label()
+        Me.lblArariRitu_Title = New System.Windows.Forms.Label()
+        Me.lblArariGak = New System.Windows.Forms.Label()
+        Me.lblArariGak_Title = New System.Windows.Forms.Label()
+        Me.bgwKousin = New System.ComponentModel.BackgroundWorker()
+        Me.lblMode = New System.Windows.Forms.Label()
+        Me.mnuSpd = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.mnuRowIns = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRowUp = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRowDown = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuHint = New System.Windows.Forms.ToolStripMenuItem()
+        Me.bgwKick_WithWait = New System.ComponentModel.BackgroundWorker()
+        Me.GcShortcut1 = New GrapeCity.Win.Editors.GcShortcut(Me.components)
+        Me.bgwKick_NoWait = New System.ComponentModel.BackgroundWorker()
+        Me.lblDenpyoInfo = New System.Windows.Forms.Label()
+        Me.pnlFoot.SuspendLayout()
+        Me.pnlTitle.SuspendLayout()
+        Me.pnl1.SuspendLayout()
+        Me.grpKey.SuspendLayout()
+        Me.pnlKey.SuspendLayout()
+        CType(Me.txtJyuNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTokskNm2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTokskNm1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboTaxProcFl, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTokskCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDenNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.grpHd.SuspendLayout()
+        Me.pnlHd.SuspendLayout()
+        Me.pnlHdLine_10.SuspendLayout()
+        CType(Me.txtTekiNm2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTekiNm1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTekiCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_9.SuspendLayout()
+        CType(Me.cboVesselNameTitle, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboTuka, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtRate, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_8.SuspendLayout()
+        CType(Me.txtTokskTno, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlGenkakeFl.SuspendLayout()
+        CType(Me.txtKenmei, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_6.SuspendLayout()
+        CType(Me.txtAdr3, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtNounyuGotantou, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtAdr4, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_4.SuspendLayout()
+        CType(Me.txtPostNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtAdr2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtAdr1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_3.SuspendLayout()
+        CType(Me.txtFaxNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtNounyuNm2, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTelNo, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtNounyuNm1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtNounyuCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_2.SuspendLayout()
+        CType(Me.txtGotantou, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTanCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlHdLine_1.SuspendLayout()
+        CType(Me.txtHaitYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtTikuCd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtSimeYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtDenYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlSokuden.SuspendLayout()
+        Me.pnlSetumei.SuspendLayout()
+        Me.grpBd.SuspendLayout()
+        Me.pnlBd_Spd.SuspendLayout()
+        CType(Me.cboEditor_TankaFl, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Bikou, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Kazei, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorStr_Cd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Tani, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Hinsyu, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.cboEditor_Denku, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorYmd, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorNum, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtEditorStr_Nm, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.spd1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.spd1_Main, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.pnlBd_Total.SuspendLayout()
+        CType(Me.txtNebiki, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.txtZeiSum, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.mnuSpd.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'pnlFoot
+        '
+        Me.pnlFoot.Controls.Add(Me.lblDenpyoInfo)
+        Me.pnlFoot.Location = New System.Drawing.Point(0, 551)
+        Me.pnlFoot.Size = New System.Drawing.Size(1284, 42)
+        Me.pnlFoot.TabIndex = 3
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF6, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF7, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF8, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF9, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF10, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF11, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF12, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblF5, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF9, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF10, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF8, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF11, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF7, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF12, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF6, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.btnF5, 0)
+        Me.pnlFoot.Controls.SetChildIndex(Me.lblDenpyoInfo, 0)
+        '
+        'btnF5
+        '
+        Me.btnF5.Text = "更新"
+        '
+        'btnF11
+        '
+        Me.btnF11.Text = "明細拡大"
+        '
+        'btnF8
+        '
+        Me.btnF8.Text = "修正"
+        '
+        'btnF10
+        '
+        Me.btnF10.Text = "複写"
+        '
+        'pnlTitle
+        '
+        Me.pnlTitle.Controls.Add(Me.lblMode)
+        Me.pnlTitle.Controls.Add(Me.Ani_ProgressRev1)
+        Me.pnlTitle.Size = New System.Drawing.Size(1284, 34)
+        Me.pnlTitle.TabIndex = 0
+        Me.pnlTitle.Controls.SetChildIndex(Me.Ani_ProgressRev1, 0)
+        Me.pnlTitle.Controls.SetChildIndex(Me.lblFrmTitle, 0)
+        Me.pnlTitle.Controls.SetChildIndex(Me.lblMode, 0)
+        '
+        'lblFrmTitle
+        '
+        Me.lblFrmTitle.TabIndex = 0
+        Me.lblFrmTitle.Text = C_GAMEN_NAME
+        '
+        'pnl1
+        '
+        Me.pnl1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnl1.Controls.Add(Me.grpBd)
+        Me.pnl1.Controls.Add(Me.grpHd)
+        Me.pnl1.Controls.Add(Me.grpKey)
+        Me.pnl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnl1.Location = New System.Drawing.Point(0, 34)
+        Me.pnl1.Size = New System.Drawing.Size(1284, 469)
+        Me.pnl1.TabIndex = 1
+        '
+        'Ani_ProgressRev1
+        '
+        Me.Ani_ProgressRev1.BackColor = System.Drawing.Color.Transparent
+        Me.Ani_ProgressRev1.Font = New System.Drawing.Font("ＭＳ ゴシック", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Ani_ProgressRev1.Location = New System.Drawing.Point(457, 3)
+        Me.Ani_ProgressRev1.Name = "Ani_ProgressRev1"
+        Me.Ani_ProgressRev1.Size = New System.Drawing.Size(80, 10)
+        Me.Ani_ProgressRev1.StepInterval = 100
+        Me.Ani_ProgressRev1.TabIndex = 1
+        Me.Ani_ProgressRev1.TopDotColor = System.Drawing.Color.OrangeRed
+        Me.Ani_ProgressRev1.Visible = False
+        '
+        'grpKey
+        '
+        Me.grpKey.BackColor = System.Drawing.Color.Transparent
+        Me.grpKey.Controls.Add(Me.pnlKey)
+        Me.grpKey.Dock = System.Windows.Forms.DockStyle.Top
+        Me.grpKey.Location = New System.Drawing.Point(0, 0)
+        Me.grpKey.Name = "grpKey"
+        Me.grpKey.Size = New System.Drawing.Size(1282, 64)
+        Me.grpKey.TabIndex = 1
+        Me.grpKey.TabStop = False
+        Me.grpKey.Text = "伝票指定"
+        '
+        'pnlKey
+        '
+        Me.pnlKey.Controls.Add(Me.lblDenpyoSyu)
+        Me.pnlKey.Controls.Add(Me.txtJyuNo)
+        Me.pnlKey.Controls.Add(Me.lblJyuNo_Title)
+        Me.pnlKey.Controls.Add(Me.txtTokskNm2)
+        Me.pnlKey.Controls.Add(Me.txtTokskNm1)
+        Me.pnlKey.Controls.Add(Me.cboTaxProcFl)
+        Me.pnlKey.Controls.Add(Me.txtTokskCd)
+        Me.pnlKey.Controls.Add(Me.lblZeiKbn_Title)
+        Me.pnlKey.Controls.Add(Me.lblToksk_Title)
+        Me.pnlKey.Controls.Add(Me.txtDenNo)
+        Me.pnlKey.Controls.Add(Me.lblDenNo_Title)
+        Me.pnlKey.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlKey.Location = New System.Drawing.Point(3, 16)
+        Me.pnlKey.Name = "pnlKey"
+        Me.pnlKey.Size = New System.Drawing.Size(1276, 45)
+        Me.pnlKey.TabIndex = 0
+        '
+        'lblDenpyoSyu
+        '
+        Me.lblDenpyoSyu.AutoEllipsis = True
+        Me.lblDenpyoSyu.AutoSize = True
+        Me.lblDenpyoSyu.ForeColor = System.Drawing.Color.Blue
+        Me.lblDenpyoSyu.Location = New System.Drawing.Point(836, 4)
+        Me.lblDenpyoSyu.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblDenpyoSyu.MaximumSize = New System.Drawing.Size(430, 17)
+        Me.lblDenpyoSyu.Name = "lblDenpyoSyu"
+        Me.lblDenpyoSyu.Size = New System.Drawing.Size(77, 13)
+        Me.lblDenpyoSyu.TabIndex = 25
+        Me.lblDenpyoSyu.Text = "インポート"
+        Me.lblDenpyoSyu.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtJyuNo
+        '
+        Me.txtJyuNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtJyuNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtJyuNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtJyuNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtJyuNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtJyuNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtJyuNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtJyuNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtJyuNo.Format = "Aa9"
+        Me.txtJyuNo.HighlightText = True
+        Me.txtJyuNo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtJyuNo.Location = New System.Drawing.Point(369, 1)
+        Me.txtJyuNo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtJyuNo.MaxLength = 9
+        Me.txtJyuNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtJyuNo.Name = "txtJyuNo"
+        Me.txtJyuNo.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton11})
+        Me.txtJyuNo.Size = New System.Drawing.Size(101, 19)
+        Me.txtJyuNo.TabIndex = 3
+        Me.txtJyuNo.Text = "XXXXQXXXX"
+        '
+        'DropDownButton11
+        '
+        Me.DropDownButton11.Name = "DropDownButton11"
+        '
+        'lblJyuNo_Title
+        '
+        Me.lblJyuNo_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblJyuNo_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblJyuNo_Title.Location = New System.Drawing.Point(278, 1)
+        Me.lblJyuNo_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJyuNo_Title.Name = "lblJyuNo_Title"
+        Me.lblJyuNo_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblJyuNo_Title.TabIndex = 2
+        Me.lblJyuNo_Title.Text = "受注No"
+        Me.lblJyuNo_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtTokskNm2
+        '
+        Me.txtTokskNm2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTokskNm2.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTokskNm2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskNm2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskNm2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskNm2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTokskNm2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskNm2.HighlightText = True
+        Me.txtTokskNm2.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtTokskNm2.Location = New System.Drawing.Point(523, 22)
+        Me.txtTokskNm2.MaxLength = 40
+        Me.txtTokskNm2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTokskNm2.Name = "txtTokskNm2"
+        Me.txtTokskNm2.Size = New System.Drawing.Size(290, 19)
+        Me.txtTokskNm2.TabIndex = 7
+        Me.txtTokskNm2.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtTokskNm1
+        '
+        Me.txtTokskNm1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTokskNm1.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTokskNm1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskNm1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskNm1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskNm1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTokskNm1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskNm1.HighlightText = True
+        Me.txtTokskNm1.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtTokskNm1.Location = New System.Drawing.Point(228, 22)
+        Me.txtTokskNm1.MaxLength = 40
+        Me.txtTokskNm1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTokskNm1.Name = "txtTokskNm1"
+        Me.txtTokskNm1.Size = New System.Drawing.Size(292, 19)
+        Me.txtTokskNm1.TabIndex = 6
+        Me.txtTokskNm1.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'cboTaxProcFl
+        '
+        Me.cboTaxProcFl.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboTaxProcFl.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboTaxProcFl.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboTaxProcFl.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboTaxProcFl.DropDown.AllowResize = False
+        Me.cboTaxProcFl.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTaxProcFl.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboTaxProcFl.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboTaxProcFl.ListDisabledItemStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboTaxProcFl.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboTaxProcFl.ListHeaderPane.Visible = False
+        Me.cboTaxProcFl.Location = New System.Drawing.Point(613, 1)
+        Me.cboTaxProcFl.Name = "cboTaxProcFl"
+        Me.cboTaxProcFl.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboTaxProcFl.Size = New System.Drawing.Size(125, 19)
+        Me.cboTaxProcFl.Spin.Wrap = False
+        Me.cboTaxProcFl.TabIndex = 9
+        '
+        'txtTokskCd
+        '
+        Me.txtTokskCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTokskCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTokskCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTokskCd.BackColor = System.Drawing.Color.White
+        Me.txtTokskCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTokskCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskCd.ForeColor = System.Drawing.Color.Black
+        Me.txtTokskCd.Format = "Aa9"
+        Me.txtTokskCd.HighlightText = True
+        Me.txtTokskCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTokskCd.Location = New System.Drawing.Point(91, 22)
+        Me.txtTokskCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtTokskCd.MaxLength = 14
+        Me.txtTokskCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTokskCd.Name = "txtTokskCd"
+        Me.txtTokskCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton3})
+        Me.txtTokskCd.Size = New System.Drawing.Size(136, 19)
+        Me.txtTokskCd.TabIndex = 5
+        Me.txtTokskCd.Text = "XXXXQXXXXQXXXX"
+        '
+        'DropDownButton3
+        '
+        Me.DropDownButton3.Name = "DropDownButton3"
+        '
+        'lblZeiKbn_Title
+        '
+        Me.lblZeiKbn_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblZeiKbn_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiKbn_Title.Location = New System.Drawing.Point(523, 1)
+        Me.lblZeiKbn_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblZeiKbn_Title.Name = "lblZeiKbn_Title"
+        Me.lblZeiKbn_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblZeiKbn_Title.TabIndex = 8
+        Me.lblZeiKbn_Title.Text = "税処理区分"
+        Me.lblZeiKbn_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblToksk_Title
+        '
+        Me.lblToksk_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblToksk_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblToksk_Title.Location = New System.Drawing.Point(0, 22)
+        Me.lblToksk_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblToksk_Title.Name = "lblToksk_Title"
+        Me.lblToksk_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblToksk_Title.TabIndex = 4
+        Me.lblToksk_Title.Text = "得意先"
+        Me.lblToksk_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtDenNo
+        '
+        Me.txtDenNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtDenNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtDenNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtDenNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtDenNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtDenNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtDenNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtDenNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtDenNo.Format = "9"
+        Me.txtDenNo.HighlightText = True
+        Me.txtDenNo.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtDenNo.Location = New System.Drawing.Point(91, 1)
+        Me.txtDenNo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtDenNo.MaxLength = 9
+        Me.txtDenNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtDenNo.Name = "txtDenNo"
+        Me.txtDenNo.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton1})
+        Me.txtDenNo.Size = New System.Drawing.Size(101, 19)
+        Me.txtDenNo.TabIndex = 1
+        Me.txtDenNo.Text = "999999999"
+        '
+        'DropDownButton1
+        '
+        Me.DropDownButton1.Name = "DropDownButton1"
+        '
+        'lblDenNo_Title
+        '
+        Me.lblDenNo_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblDenNo_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblDenNo_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblDenNo_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblDenNo_Title.Name = "lblDenNo_Title"
+        Me.lblDenNo_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblDenNo_Title.TabIndex = 0
+        Me.lblDenNo_Title.Text = "伝票No"
+        Me.lblDenNo_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'grpHd
+        '
+        Me.grpHd.BackColor = System.Drawing.Color.Transparent
+        Me.grpHd.Controls.Add(Me.pnlHd)
+        Me.grpHd.Dock = System.Windows.Forms.DockStyle.Top
+        Me.grpHd.Location = New System.Drawing.Point(0, 64)
+        Me.grpHd.Name = "grpHd"
+        Me.grpHd.Size = New System.Drawing.Size(1282, 199)
+        Me.grpHd.TabIndex = 2
+        Me.grpHd.TabStop = False
+        Me.grpHd.Text = "基本情報"
+        '
+        'pnlHd
+        '
+        Me.pnlHd.AutoScroll = True
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_10)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_9)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_8)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_6)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_4)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_3)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_2)
+        Me.pnlHd.Controls.Add(Me.pnlHdLine_1)
+        Me.pnlHd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlHd.Location = New System.Drawing.Point(3, 16)
+        Me.pnlHd.Name = "pnlHd"
+        Me.pnlHd.Size = New System.Drawing.Size(1276, 180)
+        Me.pnlHd.TabIndex = 0
+        '
+        'pnlHdLine_10
+        '
+        Me.pnlHdLine_10.Controls.Add(Me.lblMemo)
+        Me.pnlHdLine_10.Controls.Add(Me.btnMemo)
+        Me.pnlHdLine_10.Controls.Add(Me.txtTekiNm2)
+        Me.pnlHdLine_10.Controls.Add(Me.txtTekiNm1)
+        Me.pnlHdLine_10.Controls.Add(Me.lblTekiyou_Title)
+        Me.pnlHdLine_10.Controls.Add(Me.txtTekiCd)
+        Me.pnlHdLine_10.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_10.Location = New System.Drawing.Point(0, 147)
+        Me.pnlHdLine_10.Name = "pnlHdLine_10"
+        Me.pnlHdLine_10.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_10.TabIndex = 7
+        '
+        'lblMemo
+        '
+        Me.lblMemo.AutoSize = True
+        Me.lblMemo.ForeColor = System.Drawing.Color.Blue
+        Me.lblMemo.Location = New System.Drawing.Point(620, 4)
+        Me.lblMemo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblMemo.Name = "lblMemo"
+        Me.lblMemo.Size = New System.Drawing.Size(77, 13)
+        Me.lblMemo.TabIndex = 16
+        Me.lblMemo.Text = "ＫＫＫＫＱ"
+        Me.lblMemo.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'btnMemo
+        '
+        Me.btnMemo.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnMemo.ForeColor = System.Drawing.Color.White
+        Me.btnMemo.Location = New System.Drawing.Point(523, 0)
+        Me.btnMemo.Name = "btnMemo"
+        Me.btnMemo.Size = New System.Drawing.Size(94, 21)
+        Me.btnMemo.TabIndex = 6
+        Me.btnMemo.Text = "メモ 有"
+        Me.btnMemo.UseVisualStyleBackColor = False
+        '
+        'txtTekiNm2
+        '
+        Me.txtTekiNm2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTekiNm2.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTekiNm2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTekiNm2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTekiNm2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTekiNm2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTekiNm2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTekiNm2.HighlightText = True
+        Me.txtTekiNm2.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtTekiNm2.Location = New System.Drawing.Point(357, 1)
+        Me.txtTekiNm2.MaxLength = 40
+        Me.txtTekiNm2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTekiNm2.Name = "txtTekiNm2"
+        Me.txtTekiNm2.Size = New System.Drawing.Size(163, 19)
+        Me.txtTekiNm2.TabIndex = 3
+        Me.txtTekiNm2.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtTekiNm1
+        '
+        Me.txtTekiNm1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTekiNm1.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTekiNm1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTekiNm1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTekiNm1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTekiNm1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTekiNm1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTekiNm1.HighlightText = True
+        Me.txtTekiNm1.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtTekiNm1.Location = New System.Drawing.Point(194, 1)
+        Me.txtTekiNm1.MaxLength = 40
+        Me.txtTekiNm1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTekiNm1.Name = "txtTekiNm1"
+        Me.txtTekiNm1.Size = New System.Drawing.Size(159, 19)
+        Me.txtTekiNm1.TabIndex = 2
+        Me.txtTekiNm1.Text = "ＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'lblTekiyou_Title
+        '
+        Me.lblTekiyou_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTekiyou_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTekiyou_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblTekiyou_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTekiyou_Title.Name = "lblTekiyou_Title"
+        Me.lblTekiyou_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTekiyou_Title.TabIndex = 0
+        Me.lblTekiyou_Title.Text = "摘要"
+        Me.lblTekiyou_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtTekiCd
+        '
+        Me.txtTekiCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTekiCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTekiCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTekiCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTekiCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTekiCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTekiCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTekiCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTekiCd.Format = "Aa9"
+        Me.txtTekiCd.HighlightText = True
+        Me.txtTekiCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTekiCd.Location = New System.Drawing.Point(91, 1)
+        Me.txtTekiCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtTekiCd.MaxLength = 7
+        Me.txtTekiCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTekiCd.Name = "txtTekiCd"
+        Me.txtTekiCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton6})
+        Me.txtTekiCd.Size = New System.Drawing.Size(101, 19)
+        Me.txtTekiCd.TabIndex = 1
+        Me.txtTekiCd.Text = "XXXXQXX"
+        '
+        'DropDownButton6
+        '
+        Me.DropDownButton6.Name = "DropDownButton6"
+        '
+        'pnlHdLine_9
+        '
+        Me.pnlHdLine_9.Controls.Add(Me.lblVessel)
+        Me.pnlHdLine_9.Controls.Add(Me.lblShipVia_Title)
+        Me.pnlHdLine_9.Controls.Add(Me.lblShipVia)
+        Me.pnlHdLine_9.Controls.Add(Me.Label2)
+        Me.pnlHdLine_9.Controls.Add(Me.btnVessel)
+        Me.pnlHdLine_9.Controls.Add(Me.lblTuka_Title)
+        Me.pnlHdLine_9.Controls.Add(Me.cboVesselNameTitle)
+        Me.pnlHdLine_9.Controls.Add(Me.lblRate_Tani)
+        Me.pnlHdLine_9.Controls.Add(Me.btnShipVia)
+        Me.pnlHdLine_9.Controls.Add(Me.cboTuka)
+        Me.pnlHdLine_9.Controls.Add(Me.lblRate_Title)
+        Me.pnlHdLine_9.Controls.Add(Me.txtRate)
+        Me.pnlHdLine_9.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_9.Location = New System.Drawing.Point(0, 126)
+        Me.pnlHdLine_9.Name = "pnlHdLine_9"
+        Me.pnlHdLine_9.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_9.TabIndex = 6
+        Me.pnlHdLine_9.Tag = "海外"
+        '
+        'lblVessel
+        '
+        Me.lblVessel.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblVessel.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lblVessel.ForeColor = System.Drawing.Color.Black
+        Me.lblVessel.Location = New System.Drawing.Point(1093, 1)
+        Me.lblVessel.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblVessel.Name = "lblVessel"
+        Me.lblVessel.Size = New System.Drawing.Size(135, 19)
+        Me.lblVessel.TabIndex = 20
+        Me.lblVessel.Text = "XXXXXXXXXXXXX"
+        Me.lblVessel.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblShipVia_Title
+        '
+        Me.lblShipVia_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblShipVia_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblShipVia_Title.Location = New System.Drawing.Point(523, 1)
+        Me.lblShipVia_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblShipVia_Title.Name = "lblShipVia_Title"
+        Me.lblShipVia_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblShipVia_Title.TabIndex = 12
+        Me.lblShipVia_Title.Text = "Ship Via"
+        Me.lblShipVia_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblShipVia
+        '
+        Me.lblShipVia.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblShipVia.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.lblShipVia.ForeColor = System.Drawing.Color.Black
+        Me.lblShipVia.Location = New System.Drawing.Point(691, 1)
+        Me.lblShipVia.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblShipVia.Name = "lblShipVia"
+        Me.lblShipVia.Size = New System.Drawing.Size(122, 19)
+        Me.lblShipVia.TabIndex = 15
+        Me.lblShipVia.Text = "XXXXXXXXXXX"
+        Me.lblShipVia.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'Label2
+        '
+        Me.Label2.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.Label2.ForeColor = System.Drawing.Color.Black
+        Me.Label2.Location = New System.Drawing.Point(814, 1)
+        Me.Label2.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(90, 19)
+        Me.Label2.TabIndex = 17
+        Me.Label2.Text = "船名等"
+        Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'btnVessel
+        '
+        Me.btnVessel.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnVessel.ForeColor = System.Drawing.Color.White
+        Me.btnVessel.Location = New System.Drawing.Point(1020, 0)
+        Me.btnVessel.Name = "btnVessel"
+        Me.btnVessel.Size = New System.Drawing.Size(72, 21)
+        Me.btnVessel.TabIndex = 4
+        Me.btnVessel.Text = "入力"
+        Me.btnVessel.UseVisualStyleBackColor = False
+        '
+        'lblTuka_Title
+        '
+        Me.lblTuka_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTuka_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTuka_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblTuka_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTuka_Title.Name = "lblTuka_Title"
+        Me.lblTuka_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTuka_Title.TabIndex = 21
+        Me.lblTuka_Title.Text = "通貨"
+        Me.lblTuka_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'cboVesselNameTitle
+        '
+        Me.cboVesselNameTitle.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboVesselNameTitle.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboVesselNameTitle.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboVesselNameTitle.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboVesselNameTitle.DropDown.AllowResize = False
+        Me.cboVesselNameTitle.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboVesselNameTitle.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboVesselNameTitle.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboVesselNameTitle.ListDisabledItemStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboVesselNameTitle.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboVesselNameTitle.ListHeaderPane.Visible = False
+        Me.cboVesselNameTitle.Location = New System.Drawing.Point(904, 1)
+        Me.cboVesselNameTitle.Name = "cboVesselNameTitle"
+        Me.cboVesselNameTitle.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboVesselNameTitle.Size = New System.Drawing.Size(115, 19)
+        Me.cboVesselNameTitle.Spin.Wrap = False
+        Me.cboVesselNameTitle.TabIndex = 3
+        '
+        'lblRate_Tani
+        '
+        Me.lblRate_Tani.ForeColor = System.Drawing.Color.Black
+        Me.lblRate_Tani.Location = New System.Drawing.Point(465, 1)
+        Me.lblRate_Tani.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblRate_Tani.Name = "lblRate_Tani"
+        Me.lblRate_Tani.Size = New System.Drawing.Size(20, 19)
+        Me.lblRate_Tani.TabIndex = 23
+        Me.lblRate_Tani.Text = "円"
+        Me.lblRate_Tani.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'btnShipVia
+        '
+        Me.btnShipVia.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
+        Me.btnShipVia.ForeColor = System.Drawing.Color.White
+        Me.btnShipVia.Location = New System.Drawing.Point(616, 0)
+        Me.btnShipVia.Name = "btnShipVia"
+        Me.btnShipVia.Size = New System.Drawing.Size(72, 21)
+        Me.btnShipVia.TabIndex = 2
+        Me.btnShipVia.Text = "入力"
+        Me.btnShipVia.UseVisualStyleBackColor = False
+        '
+        'cboTuka
+        '
+        Me.cboTuka.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboTuka.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboTuka.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboTuka.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboTuka.DropDown.AllowResize = False
+        Me.cboTuka.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboTuka.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboTuka.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboTuka.ListDisabledItemStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.cboTuka.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboTuka.ListHeaderPane.Visible = False
+        Me.cboTuka.Location = New System.Drawing.Point(91, 1)
+        Me.cboTuka.Name = "cboTuka"
+        Me.cboTuka.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboTuka.Size = New System.Drawing.Size(66, 19)
+        Me.cboTuka.Spin.Wrap = False
+        Me.cboTuka.TabIndex = 0
+        '
+        'lblRate_Title
+        '
+        Me.lblRate_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblRate_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblRate_Title.Location = New System.Drawing.Point(278, 1)
+        Me.lblRate_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblRate_Title.Name = "lblRate_Title"
+        Me.lblRate_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblRate_Title.TabIndex = 22
+        Me.lblRate_Title.Text = "ﾚｰﾄ"
+        Me.lblRate_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtRate
+        '
+        Me.txtRate.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtRate.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtRate.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtRate.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtRate.DropDown.AllowDrop = False
+        Me.txtRate.Fields.DecimalPart.MaxDigits = 4
+        Me.txtRate.Fields.IntegerPart.GroupSizes = New Integer(-1) {}
+        Me.txtRate.Fields.IntegerPart.MaxDigits = 4
+        Me.txtRate.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtRate.HighlightText = True
+        Me.txtRate.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtRate.Location = New System.Drawing.Point(369, 1)
+        Me.txtRate.Name = "txtRate"
+        Me.txtRate.orgDisableArrowKeys = False
+        Me.txtRate.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtRate.orgMaxValue = New Decimal(New Integer() {9999, 0, 0, 0})
+        Me.txtRate.orgMinValue = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.txtRate.Size = New System.Drawing.Size(90, 19)
+        Me.txtRate.Spin.AllowSpin = False
+        Me.txtRate.Spin.SpinOnKeys = False
+        Me.txtRate.Spin.SpinOnWheel = False
+        Me.txtRate.Spin.Wrap = False
+        Me.txtRate.TabIndex = 1
+        Me.txtRate.Value = New Decimal(New Integer() {99999999, 0, 0, 262144})
+        Me.txtRate.ValueSign = GrapeCity.Win.Editors.ValueSignControl.NegativeOnly
+        '
+        'pnlHdLine_8
+        '
+        Me.pnlHdLine_8.Controls.Add(Me.txtTokskTno)
+        Me.pnlHdLine_8.Controls.Add(Me.lblGenkakeFl_Title)
+        Me.pnlHdLine_8.Controls.Add(Me.pnlGenkakeFl)
+        Me.pnlHdLine_8.Controls.Add(Me.txtKenmei)
+        Me.pnlHdLine_8.Controls.Add(Me.lblTokskTno_Title)
+        Me.pnlHdLine_8.Controls.Add(Me.lblKenmei_Title)
+        Me.pnlHdLine_8.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_8.Location = New System.Drawing.Point(0, 105)
+        Me.pnlHdLine_8.Name = "pnlHdLine_8"
+        Me.pnlHdLine_8.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_8.TabIndex = 5
+        '
+        'txtTokskTno
+        '
+        Me.txtTokskTno.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTokskTno.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTokskTno.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTokskTno.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTokskTno.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTokskTno.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTokskTno.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTokskTno.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTokskTno.HighlightText = True
+        Me.txtTokskTno.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.txtTokskTno.Location = New System.Drawing.Point(613, 1)
+        Me.txtTokskTno.MaxLength = 20
+        Me.txtTokskTno.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTokskTno.Name = "txtTokskTno"
+        Me.txtTokskTno.Size = New System.Drawing.Size(200, 19)
+        Me.txtTokskTno.TabIndex = 4
+        Me.txtTokskTno.Text = "XXXXQXXXXQXXXXQXXXXQ"
+        '
+        'lblGenkakeFl_Title
+        '
+        Me.lblGenkakeFl_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblGenkakeFl_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblGenkakeFl_Title.Location = New System.Drawing.Point(814, 1)
+        Me.lblGenkakeFl_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblGenkakeFl_Title.Name = "lblGenkakeFl_Title"
+        Me.lblGenkakeFl_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblGenkakeFl_Title.TabIndex = 4
+        Me.lblGenkakeFl_Title.Text = "現掛区分"
+        Me.lblGenkakeFl_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlGenkakeFl
+        '
+        Me.pnlGenkakeFl.BackColor = System.Drawing.Color.Transparent
+        Me.pnlGenkakeFl.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlGenkakeFl.Controls.Add(Me.radGenkakeFl_Mae)
+        Me.pnlGenkakeFl.Controls.Add(Me.radGenkakeFl_Cash)
+        Me.pnlGenkakeFl.Controls.Add(Me.radGenkakeFl_Kake)
+        Me.pnlGenkakeFl.Location = New System.Drawing.Point(904, 1)
+        Me.pnlGenkakeFl.Name = "pnlGenkakeFl"
+        Me.pnlGenkakeFl.Size = New System.Drawing.Size(170, 19)
+        Me.pnlGenkakeFl.TabIndex = 5
+        '
+        'radGenkakeFl_Mae
+        '
+        Me.radGenkakeFl_Mae.AutoSize = True
+        Me.radGenkakeFl_Mae.Location = New System.Drawing.Point(110, 0)
+        Me.radGenkakeFl_Mae.Name = "radGenkakeFl_Mae"
+        Me.radGenkakeFl_Mae.Size = New System.Drawing.Size(53, 17)
+        Me.radGenkakeFl_Mae.TabIndex = 2
+        Me.radGenkakeFl_Mae.Text = "前受"
+        Me.radGenkakeFl_Mae.UseVisualStyleBackColor = True
+        '
+        'radGenkakeFl_Cash
+        '
+        Me.radGenkakeFl_Cash.AutoSize = True
+        Me.radGenkakeFl_Cash.Location = New System.Drawing.Point(50, 0)
+        Me.radGenkakeFl_Cash.Name = "radGenkakeFl_Cash"
+        Me.radGenkakeFl_Cash.Size = New System.Drawing.Size(53, 17)
+        Me.radGenkakeFl_Cash.TabIndex = 1
+        Me.radGenkakeFl_Cash.Text = "現金"
+        Me.radGenkakeFl_Cash.UseVisualStyleBackColor = True
+        '
+        'radGenkakeFl_Kake
+        '
+        Me.radGenkakeFl_Kake.AutoSize = True
+        Me.radGenkakeFl_Kake.Checked = True
+        Me.radGenkakeFl_Kake.Location = New System.Drawing.Point(4, 0)
+        Me.radGenkakeFl_Kake.Name = "radGenkakeFl_Kake"
+        Me.radGenkakeFl_Kake.Size = New System.Drawing.Size(39, 17)
+        Me.radGenkakeFl_Kake.TabIndex = 0
+        Me.radGenkakeFl_Kake.TabStop = True
+        Me.radGenkakeFl_Kake.Text = "掛"
+        Me.radGenkakeFl_Kake.UseVisualStyleBackColor = True
+        '
+        'txtKenmei
+        '
+        Me.txtKenmei.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtKenmei.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtKenmei.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtKenmei.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtKenmei.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtKenmei.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtKenmei.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtKenmei.HighlightText = True
+        Me.txtKenmei.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtKenmei.Location = New System.Drawing.Point(91, 1)
+        Me.txtKenmei.MaxLength = 40
+        Me.txtKenmei.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtKenmei.Name = "txtKenmei"
+        Me.txtKenmei.Size = New System.Drawing.Size(290, 19)
+        Me.txtKenmei.TabIndex = 1
+        Me.txtKenmei.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        '
+        'lblTokskTno_Title
+        '
+        Me.lblTokskTno_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTokskTno_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTokskTno_Title.Location = New System.Drawing.Point(523, 1)
+        Me.lblTokskTno_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTokskTno_Title.Name = "lblTokskTno_Title"
+        Me.lblTokskTno_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTokskTno_Title.TabIndex = 3
+        Me.lblTokskTno_Title.Text = "先方注文No"
+        Me.lblTokskTno_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblKenmei_Title
+        '
+        Me.lblKenmei_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblKenmei_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblKenmei_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblKenmei_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblKenmei_Title.Name = "lblKenmei_Title"
+        Me.lblKenmei_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblKenmei_Title.TabIndex = 5
+        Me.lblKenmei_Title.Text = "件名"
+        Me.lblKenmei_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlHdLine_6
+        '
+        Me.pnlHdLine_6.Controls.Add(Me.lblNounyuGotantou_Sama)
+        Me.pnlHdLine_6.Controls.Add(Me.txtAdr3)
+        Me.pnlHdLine_6.Controls.Add(Me.txtNounyuGotantou)
+        Me.pnlHdLine_6.Controls.Add(Me.txtAdr4)
+        Me.pnlHdLine_6.Controls.Add(Me.lblNounyuGotantou_Title)
+        Me.pnlHdLine_6.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_6.Location = New System.Drawing.Point(0, 84)
+        Me.pnlHdLine_6.Name = "pnlHdLine_6"
+        Me.pnlHdLine_6.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_6.TabIndex = 4
+        Me.pnlHdLine_6.Tag = "海外"
+        '
+        'lblNounyuGotantou_Sama
+        '
+        Me.lblNounyuGotantou_Sama.BackColor = System.Drawing.Color.Transparent
+        Me.lblNounyuGotantou_Sama.ForeColor = System.Drawing.Color.Black
+        Me.lblNounyuGotantou_Sama.Location = New System.Drawing.Point(1138, 1)
+        Me.lblNounyuGotantou_Sama.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblNounyuGotantou_Sama.Name = "lblNounyuGotantou_Sama"
+        Me.lblNounyuGotantou_Sama.Size = New System.Drawing.Size(20, 19)
+        Me.lblNounyuGotantou_Sama.TabIndex = 9
+        Me.lblNounyuGotantou_Sama.Text = "様"
+        Me.lblNounyuGotantou_Sama.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtAdr3
+        '
+        Me.txtAdr3.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtAdr3.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtAdr3.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtAdr3.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtAdr3.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtAdr3.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtAdr3.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtAdr3.HighlightText = True
+        Me.txtAdr3.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtAdr3.Location = New System.Drawing.Point(194, 1)
+        Me.txtAdr3.MaxLength = 40
+        Me.txtAdr3.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtAdr3.Name = "txtAdr3"
+        Me.txtAdr3.Size = New System.Drawing.Size(326, 19)
+        Me.txtAdr3.TabIndex = 5
+        Me.txtAdr3.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        '
+        'txtNounyuGotantou
+        '
+        Me.txtNounyuGotantou.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtNounyuGotantou.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtNounyuGotantou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtNounyuGotantou.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNounyuGotantou.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNounyuGotantou.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtNounyuGotantou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtNounyuGotantou.HighlightText = True
+        Me.txtNounyuGotantou.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtNounyuGotantou.Location = New System.Drawing.Point(904, 1)
+        Me.txtNounyuGotantou.MaxLength = 100
+        Me.txtNounyuGotantou.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtNounyuGotantou.Name = "txtNounyuGotantou"
+        Me.txtNounyuGotantou.Size = New System.Drawing.Size(230, 19)
+        Me.txtNounyuGotantou.TabIndex = 8
+        Me.txtNounyuGotantou.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        '
+        'txtAdr4
+        '
+        Me.txtAdr4.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtAdr4.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtAdr4.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtAdr4.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtAdr4.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtAdr4.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtAdr4.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtAdr4.HighlightText = True
+        Me.txtAdr4.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtAdr4.Location = New System.Drawing.Point(523, 1)
+        Me.txtAdr4.MaxLength = 40
+        Me.txtAdr4.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtAdr4.Name = "txtAdr4"
+        Me.txtAdr4.Size = New System.Drawing.Size(290, 19)
+        Me.txtAdr4.TabIndex = 6
+        Me.txtAdr4.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        '
+        'lblNounyuGotantou_Title
+        '
+        Me.lblNounyuGotantou_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblNounyuGotantou_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblNounyuGotantou_Title.Location = New System.Drawing.Point(813, 1)
+        Me.lblNounyuGotantou_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblNounyuGotantou_Title.Name = "lblNounyuGotantou_Title"
+        Me.lblNounyuGotantou_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblNounyuGotantou_Title.TabIndex = 7
+        Me.lblNounyuGotantou_Title.Text = "納ご担当"
+        Me.lblNounyuGotantou_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlHdLine_4
+        '
+        Me.pnlHdLine_4.Controls.Add(Me.txtPostNo)
+        Me.pnlHdLine_4.Controls.Add(Me.txtAdr2)
+        Me.pnlHdLine_4.Controls.Add(Me.txtAdr1)
+        Me.pnlHdLine_4.Controls.Add(Me.lblAdr_Title)
+        Me.pnlHdLine_4.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_4.Location = New System.Drawing.Point(0, 63)
+        Me.pnlHdLine_4.Name = "pnlHdLine_4"
+        Me.pnlHdLine_4.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_4.TabIndex = 3
+        '
+        'txtPostNo
+        '
+        Me.txtPostNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtPostNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtPostNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtPostNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtPostNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtPostNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtPostNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtPostNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtPostNo.HighlightText = True
+        Me.txtPostNo.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.txtPostNo.Location = New System.Drawing.Point(91, 1)
+        Me.txtPostNo.MaxLength = 8
+        Me.txtPostNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtPostNo.Name = "txtPostNo"
+        Me.txtPostNo.Size = New System.Drawing.Size(101, 19)
+        Me.txtPostNo.TabIndex = 1
+        Me.txtPostNo.Text = "XXXXQXXX"
+        '
+        'txtAdr2
+        '
+        Me.txtAdr2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtAdr2.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtAdr2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtAdr2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtAdr2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtAdr2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtAdr2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtAdr2.HighlightText = True
+        Me.txtAdr2.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtAdr2.Location = New System.Drawing.Point(523, 1)
+        Me.txtAdr2.MaxLength = 40
+        Me.txtAdr2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtAdr2.Name = "txtAdr2"
+        Me.txtAdr2.Size = New System.Drawing.Size(290, 19)
+        Me.txtAdr2.TabIndex = 3
+        Me.txtAdr2.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        '
+        'txtAdr1
+        '
+        Me.txtAdr1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtAdr1.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtAdr1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtAdr1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtAdr1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtAdr1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtAdr1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtAdr1.HighlightText = True
+        Me.txtAdr1.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtAdr1.Location = New System.Drawing.Point(194, 1)
+        Me.txtAdr1.MaxLength = 40
+        Me.txtAdr1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtAdr1.Name = "txtAdr1"
+        Me.txtAdr1.Size = New System.Drawing.Size(326, 19)
+        Me.txtAdr1.TabIndex = 2
+        Me.txtAdr1.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        '
+        'lblAdr_Title
+        '
+        Me.lblAdr_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblAdr_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblAdr_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblAdr_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblAdr_Title.Name = "lblAdr_Title"
+        Me.lblAdr_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblAdr_Title.TabIndex = 0
+        Me.lblAdr_Title.Text = "住所"
+        Me.lblAdr_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlHdLine_3
+        '
+        Me.pnlHdLine_3.Controls.Add(Me.txtFaxNo)
+        Me.pnlHdLine_3.Controls.Add(Me.txtNounyuNm2)
+        Me.pnlHdLine_3.Controls.Add(Me.txtTelNo)
+        Me.pnlHdLine_3.Controls.Add(Me.txtNounyuNm1)
+        Me.pnlHdLine_3.Controls.Add(Me.lblTelFaxNo_Title)
+        Me.pnlHdLine_3.Controls.Add(Me.txtNounyuCd)
+        Me.pnlHdLine_3.Controls.Add(Me.lblNounyu_Title)
+        Me.pnlHdLine_3.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_3.Location = New System.Drawing.Point(0, 42)
+        Me.pnlHdLine_3.Name = "pnlHdLine_3"
+        Me.pnlHdLine_3.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_3.TabIndex = 2
+        '
+        'txtFaxNo
+        '
+        Me.txtFaxNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtFaxNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtFaxNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtFaxNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtFaxNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtFaxNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtFaxNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtFaxNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtFaxNo.HighlightText = True
+        Me.txtFaxNo.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.txtFaxNo.Location = New System.Drawing.Point(1020, 1)
+        Me.txtFaxNo.MaxLength = 15
+        Me.txtFaxNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtFaxNo.Name = "txtFaxNo"
+        Me.txtFaxNo.Size = New System.Drawing.Size(115, 19)
+        Me.txtFaxNo.TabIndex = 6
+        Me.txtFaxNo.Text = "XXXXQXXXXQXXXXQ"
+        '
+        'txtNounyuNm2
+        '
+        Me.txtNounyuNm2.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtNounyuNm2.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtNounyuNm2.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtNounyuNm2.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNounyuNm2.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNounyuNm2.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtNounyuNm2.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtNounyuNm2.HighlightText = True
+        Me.txtNounyuNm2.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtNounyuNm2.Location = New System.Drawing.Point(523, 1)
+        Me.txtNounyuNm2.MaxLength = 40
+        Me.txtNounyuNm2.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtNounyuNm2.Name = "txtNounyuNm2"
+        Me.txtNounyuNm2.Size = New System.Drawing.Size(290, 19)
+        Me.txtNounyuNm2.TabIndex = 3
+        Me.txtNounyuNm2.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        '
+        'txtTelNo
+        '
+        Me.txtTelNo.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTelNo.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTelNo.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTelNo.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTelNo.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTelNo.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTelNo.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTelNo.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTelNo.HighlightText = True
+        Me.txtTelNo.ImeMode = System.Windows.Forms.ImeMode.Off
+        Me.txtTelNo.Location = New System.Drawing.Point(904, 1)
+        Me.txtTelNo.MaxLength = 15
+        Me.txtTelNo.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTelNo.Name = "txtTelNo"
+        Me.txtTelNo.Size = New System.Drawing.Size(115, 19)
+        Me.txtTelNo.TabIndex = 5
+        Me.txtTelNo.Text = "XXXXQXXXXQXXXXQ"
+        '
+        'txtNounyuNm1
+        '
+        Me.txtNounyuNm1.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtNounyuNm1.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtNounyuNm1.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtNounyuNm1.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNounyuNm1.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNounyuNm1.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtNounyuNm1.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtNounyuNm1.HighlightText = True
+        Me.txtNounyuNm1.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtNounyuNm1.Location = New System.Drawing.Point(194, 1)
+        Me.txtNounyuNm1.MaxLength = 40
+        Me.txtNounyuNm1.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtNounyuNm1.Name = "txtNounyuNm1"
+        Me.txtNounyuNm1.Size = New System.Drawing.Size(326, 19)
+        Me.txtNounyuNm1.TabIndex = 2
+        Me.txtNounyuNm1.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        '
+        'lblTelFaxNo_Title
+        '
+        Me.lblTelFaxNo_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTelFaxNo_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTelFaxNo_Title.Location = New System.Drawing.Point(813, 1)
+        Me.lblTelFaxNo_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTelFaxNo_Title.Name = "lblTelFaxNo_Title"
+        Me.lblTelFaxNo_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTelFaxNo_Title.TabIndex = 4
+        Me.lblTelFaxNo_Title.Text = "TEL FAX"
+        Me.lblTelFaxNo_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtNounyuCd
+        '
+        Me.txtNounyuCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtNounyuCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtNounyuCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtNounyuCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtNounyuCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNounyuCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNounyuCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtNounyuCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtNounyuCd.Format = "Aa9"
+        Me.txtNounyuCd.HighlightText = True
+        Me.txtNounyuCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtNounyuCd.Location = New System.Drawing.Point(91, 1)
+        Me.txtNounyuCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtNounyuCd.MaxLength = 14
+        Me.txtNounyuCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtNounyuCd.Name = "txtNounyuCd"
+        Me.txtNounyuCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton5})
+        Me.txtNounyuCd.Size = New System.Drawing.Size(101, 19)
+        Me.txtNounyuCd.TabIndex = 1
+        Me.txtNounyuCd.Text = "XXXXQXXXXQXXXX"
+        '
+        'DropDownButton5
+        '
+        Me.DropDownButton5.Name = "DropDownButton5"
+        '
+        'lblNounyu_Title
+        '
+        Me.lblNounyu_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblNounyu_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblNounyu_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblNounyu_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblNounyu_Title.Name = "lblNounyu_Title"
+        Me.lblNounyu_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblNounyu_Title.TabIndex = 0
+        Me.lblNounyu_Title.Text = "納入先"
+        Me.lblNounyu_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlHdLine_2
+        '
+        Me.pnlHdLine_2.Controls.Add(Me.lblGotantou_Sama)
+        Me.pnlHdLine_2.Controls.Add(Me.lblJigyouRm)
+        Me.pnlHdLine_2.Controls.Add(Me.txtGotantou)
+        Me.pnlHdLine_2.Controls.Add(Me.lblJigyou_Title)
+        Me.pnlHdLine_2.Controls.Add(Me.lblGotantou_Title)
+        Me.pnlHdLine_2.Controls.Add(Me.txtTanCd)
+        Me.pnlHdLine_2.Controls.Add(Me.lblTanRm)
+        Me.pnlHdLine_2.Controls.Add(Me.lblTanto_Title)
+        Me.pnlHdLine_2.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_2.Location = New System.Drawing.Point(0, 21)
+        Me.pnlHdLine_2.Name = "pnlHdLine_2"
+        Me.pnlHdLine_2.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_2.TabIndex = 1
+        '
+        'lblGotantou_Sama
+        '
+        Me.lblGotantou_Sama.BackColor = System.Drawing.Color.Transparent
+        Me.lblGotantou_Sama.ForeColor = System.Drawing.Color.Black
+        Me.lblGotantou_Sama.Location = New System.Drawing.Point(819, 2)
+        Me.lblGotantou_Sama.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblGotantou_Sama.Name = "lblGotantou_Sama"
+        Me.lblGotantou_Sama.Size = New System.Drawing.Size(20, 19)
+        Me.lblGotantou_Sama.TabIndex = 8
+        Me.lblGotantou_Sama.Text = "様"
+        Me.lblGotantou_Sama.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblJigyouRm
+        '
+        Me.lblJigyouRm.AutoSize = True
+        Me.lblJigyouRm.ForeColor = System.Drawing.Color.Black
+        Me.lblJigyouRm.Location = New System.Drawing.Point(372, 4)
+        Me.lblJigyouRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJigyouRm.Name = "lblJigyouRm"
+        Me.lblJigyouRm.Size = New System.Drawing.Size(77, 13)
+        Me.lblJigyouRm.TabIndex = 4
+        Me.lblJigyouRm.Text = "ＫＫＫＫＱ"
+        Me.lblJigyouRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'txtGotantou
+        '
+        Me.txtGotantou.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtGotantou.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtGotantou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtGotantou.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtGotantou.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtGotantou.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtGotantou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtGotantou.HighlightText = True
+        Me.txtGotantou.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.txtGotantou.Location = New System.Drawing.Point(613, 1)
+        Me.txtGotantou.MaxLength = 100
+        Me.txtGotantou.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtGotantou.Name = "txtGotantou"
+        Me.txtGotantou.Size = New System.Drawing.Size(200, 19)
+        Me.txtGotantou.TabIndex = 2
+        Me.txtGotantou.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫ" &
+    "ＫＫＫＱＫＫＫＫＱ"
+        '
+        'lblJigyou_Title
+        '
+        Me.lblJigyou_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblJigyou_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblJigyou_Title.Location = New System.Drawing.Point(278, 1)
+        Me.lblJigyou_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblJigyou_Title.Name = "lblJigyou_Title"
+        Me.lblJigyou_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblJigyou_Title.TabIndex = 3
+        Me.lblJigyou_Title.Text = "事業所"
+        Me.lblJigyou_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblGotantou_Title
+        '
+        Me.lblGotantou_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblGotantou_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblGotantou_Title.Location = New System.Drawing.Point(523, 1)
+        Me.lblGotantou_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblGotantou_Title.Name = "lblGotantou_Title"
+        Me.lblGotantou_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblGotantou_Title.TabIndex = 6
+        Me.lblGotantou_Title.Text = "先方担当者"
+        Me.lblGotantou_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtTanCd
+        '
+        Me.txtTanCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTanCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTanCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTanCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTanCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTanCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTanCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTanCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTanCd.Format = "Aa9"
+        Me.txtTanCd.HighlightText = True
+        Me.txtTanCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTanCd.Location = New System.Drawing.Point(91, 1)
+        Me.txtTanCd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.txtTanCd.MaxLength = 4
+        Me.txtTanCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTanCd.Name = "txtTanCd"
+        Me.txtTanCd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton4})
+        Me.txtTanCd.Size = New System.Drawing.Size(66, 19)
+        Me.txtTanCd.TabIndex = 1
+        Me.txtTanCd.Text = "XXXX"
+        '
+        'DropDownButton4
+        '
+        Me.DropDownButton4.Name = "DropDownButton4"
+        '
+        'lblTanRm
+        '
+        Me.lblTanRm.AutoSize = True
+        Me.lblTanRm.ForeColor = System.Drawing.Color.Black
+        Me.lblTanRm.Location = New System.Drawing.Point(157, 4)
+        Me.lblTanRm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTanRm.Name = "lblTanRm"
+        Me.lblTanRm.Size = New System.Drawing.Size(77, 13)
+        Me.lblTanRm.TabIndex = 2
+        Me.lblTanRm.Text = "ＫＫＫＫＱ"
+        Me.lblTanRm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblTanto_Title
+        '
+        Me.lblTanto_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTanto_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTanto_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblTanto_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTanto_Title.Name = "lblTanto_Title"
+        Me.lblTanto_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTanto_Title.TabIndex = 0
+        Me.lblTanto_Title.Text = "担当者"
+        Me.lblTanto_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlHdLine_1
+        '
+        Me.pnlHdLine_1.Controls.Add(Me.txtHaitYmd)
+        Me.pnlHdLine_1.Controls.Add(Me.lblTikuNm)
+        Me.pnlHdLine_1.Controls.Add(Me.lblHaitYmd)
+        Me.pnlHdLine_1.Controls.Add(Me.lblTiku_Title)
+        Me.pnlHdLine_1.Controls.Add(Me.txtTikuCd)
+        Me.pnlHdLine_1.Controls.Add(Me.chkKeijoFl)
+        Me.pnlHdLine_1.Controls.Add(Me.txtSimeYmd)
+        Me.pnlHdLine_1.Controls.Add(Me.lblSimeYmd_Title)
+        Me.pnlHdLine_1.Controls.Add(Me.txtDenYmd)
+        Me.pnlHdLine_1.Controls.Add(Me.lblDenYmd_Title)
+        Me.pnlHdLine_1.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlHdLine_1.Location = New System.Drawing.Point(0, 0)
+        Me.pnlHdLine_1.Name = "pnlHdLine_1"
+        Me.pnlHdLine_1.Size = New System.Drawing.Size(1276, 21)
+        Me.pnlHdLine_1.TabIndex = 0
+        '
+        'txtHaitYmd
+        '
+        Me.txtHaitYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtHaitYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtHaitYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtHaitYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtHaitYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtHaitYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.Cell
+        Me.txtHaitYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtHaitYmd.Location = New System.Drawing.Point(613, 1)
+        Me.txtHaitYmd.Name = "txtHaitYmd"
+        Me.txtHaitYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtHaitYmd.orgMaxValue = "9999/12/31"
+        Me.txtHaitYmd.orgMinValue = "0001/01/01"
+        Me.txtHaitYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtHaitYmd.Size = New System.Drawing.Size(129, 19)
+        Me.txtHaitYmd.TabIndex = 7
+        Me.txtHaitYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'lblTikuNm
+        '
+        Me.lblTikuNm.AutoSize = True
+        Me.lblTikuNm.ForeColor = System.Drawing.Color.Black
+        Me.lblTikuNm.Location = New System.Drawing.Point(982, 4)
+        Me.lblTikuNm.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTikuNm.Name = "lblTikuNm"
+        Me.lblTikuNm.Size = New System.Drawing.Size(77, 13)
+        Me.lblTikuNm.TabIndex = 2
+        Me.lblTikuNm.Text = "ＫＫＫＫＱ"
+        Me.lblTikuNm.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblHaitYmd
+        '
+        Me.lblHaitYmd.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblHaitYmd.ForeColor = System.Drawing.Color.Black
+        Me.lblHaitYmd.Location = New System.Drawing.Point(523, 1)
+        Me.lblHaitYmd.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblHaitYmd.Name = "lblHaitYmd"
+        Me.lblHaitYmd.Size = New System.Drawing.Size(90, 19)
+        Me.lblHaitYmd.TabIndex = 6
+        Me.lblHaitYmd.Text = "出庫日"
+        Me.lblHaitYmd.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblTiku_Title
+        '
+        Me.lblTiku_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblTiku_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblTiku_Title.Location = New System.Drawing.Point(813, 1)
+        Me.lblTiku_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblTiku_Title.Name = "lblTiku_Title"
+        Me.lblTiku_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblTiku_Title.TabIndex = 0
+        Me.lblTiku_Title.Text = "地区"
+        Me.lblTiku_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtTikuCd
+        '
+        Me.txtTikuCd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtTikuCd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtTikuCd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtTikuCd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtTikuCd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtTikuCd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtTikuCd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtTikuCd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtTikuCd.Format = "Aa9#"
+        Me.txtTikuCd.HighlightText = True
+        Me.txtTikuCd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtTikuCd.Location = New System.Drawing.Point(904, 1)
+        Me.txtTikuCd.MaxLength = 4
+        Me.txtTikuCd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtTikuCd.Name = "txtTikuCd"
+        Me.txtTikuCd.orgInvalidCdClear = True
+        Me.txtTikuCd.orgLabelNm1 = Nothing
+        Me.txtTikuCd.orgLabelNm2 = Nothing
+        Me.txtTikuCd.orgLabelRm = Me.lblTikuNm
+        Me.txtTikuCd.orgNeedKeyDownSansyo = True
+        Me.txtTikuCd.orgNeedValidCheck = True
+        Me.txtTikuCd.orgNeedZaikoYou = False
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoOn
+        Me.txtTikuCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tiku
+        Me.txtTikuCd.Size = New System.Drawing.Size(75, 19)
+        Me.txtTikuCd.TabIndex = 8
+        Me.txtTikuCd.Text = "XXXX"
+        '
+        'chkKeijoFl
+        '
+        Me.chkKeijoFl.Location = New System.Drawing.Point(222, 3)
+        Me.chkKeijoFl.Name = "chkKeijoFl"
+        Me.chkKeijoFl.Size = New System.Drawing.Size(55, 17)
+        Me.chkKeijoFl.TabIndex = 4
+        Me.chkKeijoFl.Text = "計上"
+        Me.chkKeijoFl.UseVisualStyleBackColor = True
+        '
+        'txtSimeYmd
+        '
+        Me.txtSimeYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtSimeYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtSimeYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtSimeYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtSimeYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtSimeYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.Cell
+        Me.txtSimeYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtSimeYmd.Location = New System.Drawing.Point(369, 1)
+        Me.txtSimeYmd.Name = "txtSimeYmd"
+        Me.txtSimeYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtSimeYmd.orgMaxValue = "9999/12/31"
+        Me.txtSimeYmd.orgMinValue = "0001/01/01"
+        Me.txtSimeYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtSimeYmd.Size = New System.Drawing.Size(129, 19)
+        Me.txtSimeYmd.TabIndex = 5
+        Me.txtSimeYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'lblSimeYmd_Title
+        '
+        Me.lblSimeYmd_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblSimeYmd_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblSimeYmd_Title.Location = New System.Drawing.Point(278, 1)
+        Me.lblSimeYmd_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblSimeYmd_Title.Name = "lblSimeYmd_Title"
+        Me.lblSimeYmd_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblSimeYmd_Title.TabIndex = 4
+        Me.lblSimeYmd_Title.Text = "請求締日"
+        Me.lblSimeYmd_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtDenYmd
+        '
+        Me.txtDenYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtDenYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtDenYmd.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtDenYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtDenYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtDenYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.Cell
+        Me.txtDenYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtDenYmd.Location = New System.Drawing.Point(91, 1)
+        Me.txtDenYmd.Name = "txtDenYmd"
+        Me.txtDenYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtDenYmd.orgMaxValue = "9999/12/31"
+        Me.txtDenYmd.orgMinValue = "0001/01/01"
+        Me.txtDenYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtDenYmd.Size = New System.Drawing.Size(129, 19)
+        Me.txtDenYmd.TabIndex = 3
+        Me.txtDenYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        '
+        'lblDenYmd_Title
+        '
+        Me.lblDenYmd_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblDenYmd_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblDenYmd_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblDenYmd_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblDenYmd_Title.Name = "lblDenYmd_Title"
+        Me.lblDenYmd_Title.Size = New System.Drawing.Size(90, 19)
+        Me.lblDenYmd_Title.TabIndex = 2
+        Me.lblDenYmd_Title.Text = "売上日"
+        Me.lblDenYmd_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'pnlSokuden
+        '
+        Me.pnlSokuden.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.pnlSokuden.Controls.Add(Me.chkSokuden_NhnLst)
+        Me.pnlSokuden.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlSokuden.Location = New System.Drawing.Point(0, 530)
+        Me.pnlSokuden.Name = "pnlSokuden"
+        Me.pnlSokuden.Size = New System.Drawing.Size(1284, 21)
+        Me.pnlSokuden.TabIndex = 23
+        '
+        'chkSokuden_NhnLst
+        '
+        Me.chkSokuden_NhnLst.AutoSize = True
+        Me.chkSokuden_NhnLst.Location = New System.Drawing.Point(10, 2)
+        Me.chkSokuden_NhnLst.Name = "chkSokuden_NhnLst"
+        Me.chkSokuden_NhnLst.Size = New System.Drawing.Size(68, 17)
+        Me.chkSokuden_NhnLst.TabIndex = 9
+        Me.chkSokuden_NhnLst.TabStop = False
+        Me.chkSokuden_NhnLst.Text = "納品書"
+        Me.chkSokuden_NhnLst.UseVisualStyleBackColor = True
+        '
+        'pnlSetumei
+        '
+        Me.pnlSetumei.BackColor = System.Drawing.Color.Transparent
+        Me.pnlSetumei.Controls.Add(Me.lblSetumei)
+        Me.pnlSetumei.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlSetumei.Location = New System.Drawing.Point(0, 503)
+        Me.pnlSetumei.Name = "pnlSetumei"
+        Me.pnlSetumei.Size = New System.Drawing.Size(1284, 27)
+        Me.pnlSetumei.TabIndex = 2
+        '
+        'lblSetumei
+        '
+        Me.lblSetumei.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblSetumei.Location = New System.Drawing.Point(0, 0)
+        Me.lblSetumei.Name = "lblSetumei"
+        Me.lblSetumei.Size = New System.Drawing.Size(1284, 27)
+        Me.lblSetumei.TabIndex = 22
+        Me.lblSetumei.Text = "項目説明文"
+        Me.lblSetumei.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'grpBd
+        '
+        Me.grpBd.BackColor = System.Drawing.Color.Transparent
+        Me.grpBd.Controls.Add(Me.pnlBd_Spd)
+        Me.grpBd.Controls.Add(Me.pnlBd_Total)
+        Me.grpBd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.grpBd.Location = New System.Drawing.Point(0, 263)
+        Me.grpBd.Name = "grpBd"
+        Me.grpBd.Size = New System.Drawing.Size(1282, 204)
+        Me.grpBd.TabIndex = 3
+        Me.grpBd.TabStop = False
+        Me.grpBd.Text = "明細情報"
+        '
+        'pnlBd_Spd
+        '
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_TankaFl)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Bikou)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Kazei)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorStr_Cd)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Tani)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Hinsyu)
+        Me.pnlBd_Spd.Controls.Add(Me.cboEditor_Denku)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorYmd)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorNum)
+        Me.pnlBd_Spd.Controls.Add(Me.txtEditorStr_Nm)
+        Me.pnlBd_Spd.Controls.Add(Me.spd1)
+        Me.pnlBd_Spd.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlBd_Spd.Location = New System.Drawing.Point(3, 16)
+        Me.pnlBd_Spd.Name = "pnlBd_Spd"
+        Me.pnlBd_Spd.Size = New System.Drawing.Size(1276, 145)
+        Me.pnlBd_Spd.TabIndex = 0
+        '
+        'cboEditor_TankaFl
+        '
+        Me.cboEditor_TankaFl.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboEditor_TankaFl.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_TankaFl.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_TankaFl.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_TankaFl.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_TankaFl.DropDown.AllowResize = False
+        Me.cboEditor_TankaFl.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_TankaFl.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_TankaFl.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_TankaFl.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_TankaFl.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_TankaFl.ListHeaderPane.Visible = False
+        Me.cboEditor_TankaFl.Location = New System.Drawing.Point(973, 91)
+        Me.cboEditor_TankaFl.Name = "cboEditor_TankaFl"
+        Me.cboEditor_TankaFl.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_TankaFl.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_TankaFl.Spin.AllowSpin = False
+        Me.cboEditor_TankaFl.Spin.SpinOnKeys = False
+        Me.cboEditor_TankaFl.Spin.Wrap = False
+        Me.cboEditor_TankaFl.TabIndex = 101
+        Me.cboEditor_TankaFl.Visible = False
+        '
+        'cboEditor_Bikou
+        '
+        Me.cboEditor_Bikou.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboEditor_Bikou.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Bikou.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Bikou.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Bikou.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Bikou.DropDown.AllowResize = False
+        Me.cboEditor_Bikou.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Bikou.HighlightText = True
+        Me.cboEditor_Bikou.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.cboEditor_Bikou.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Bikou.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Bikou.ListHeaderPane.Visible = False
+        Me.cboEditor_Bikou.Location = New System.Drawing.Point(533, 115)
+        Me.cboEditor_Bikou.Name = "cboEditor_Bikou"
+        Me.cboEditor_Bikou.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Bikou.Size = New System.Drawing.Size(306, 19)
+        Me.cboEditor_Bikou.Spin.AllowSpin = False
+        Me.cboEditor_Bikou.TabIndex = 100
+        Me.cboEditor_Bikou.Text = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫ" &
+    "Ｑ"
+        Me.cboEditor_Bikou.Visible = False
+        '
+        'cboEditor_Kazei
+        '
+        Me.cboEditor_Kazei.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboEditor_Kazei.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Kazei.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Kazei.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Kazei.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Kazei.DropDown.AllowResize = False
+        Me.cboEditor_Kazei.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_Kazei.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Kazei.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_Kazei.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Kazei.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Kazei.ListHeaderPane.Visible = False
+        Me.cboEditor_Kazei.Location = New System.Drawing.Point(845, 90)
+        Me.cboEditor_Kazei.Name = "cboEditor_Kazei"
+        Me.cboEditor_Kazei.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Kazei.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_Kazei.Spin.AllowSpin = False
+        Me.cboEditor_Kazei.Spin.SpinOnKeys = False
+        Me.cboEditor_Kazei.Spin.Wrap = False
+        Me.cboEditor_Kazei.TabIndex = 9
+        Me.cboEditor_Kazei.Visible = False
+        '
+        'txtEditorStr_Cd
+        '
+        Me.txtEditorStr_Cd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtEditorStr_Cd.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtEditorStr_Cd.AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
+        Me.txtEditorStr_Cd.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorStr_Cd.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtEditorStr_Cd.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.txtEditorStr_Cd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorStr_Cd.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtEditorStr_Cd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorStr_Cd.Format = "Aa9"
+        Me.txtEditorStr_Cd.HighlightText = True
+        Me.txtEditorStr_Cd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtEditorStr_Cd.Location = New System.Drawing.Point(160, 90)
+        Me.txtEditorStr_Cd.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtEditorStr_Cd.Name = "txtEditorStr_Cd"
+        Me.txtEditorStr_Cd.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton7})
+        Me.txtEditorStr_Cd.Size = New System.Drawing.Size(61, 19)
+        Me.txtEditorStr_Cd.TabIndex = 1
+        Me.txtEditorStr_Cd.Text = "XXXXQ"
+        Me.txtEditorStr_Cd.Visible = False
+        '
+        'DropDownButton7
+        '
+        Me.DropDownButton7.Name = "DropDownButton7"
+        '
+        'cboEditor_Tani
+        '
+        Me.cboEditor_Tani.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboEditor_Tani.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Tani.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Tani.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Tani.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Tani.DropDown.AllowResize = False
+        Me.cboEditor_Tani.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Tani.HighlightText = True
+        Me.cboEditor_Tani.ImeMode = System.Windows.Forms.ImeMode.Hiragana
+        Me.cboEditor_Tani.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Tani.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Tani.ListHeaderPane.Visible = False
+        Me.cboEditor_Tani.Location = New System.Drawing.Point(789, 90)
+        Me.cboEditor_Tani.Name = "cboEditor_Tani"
+        Me.cboEditor_Tani.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Tani.Size = New System.Drawing.Size(50, 19)
+        Me.cboEditor_Tani.Spin.AllowSpin = False
+        Me.cboEditor_Tani.TabIndex = 8
+        Me.cboEditor_Tani.Text = "ＫＫ"
+        Me.cboEditor_Tani.Visible = False
+        '
+        'cboEditor_Hinsyu
+        '
+        Me.cboEditor_Hinsyu.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboEditor_Hinsyu.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Hinsyu.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Hinsyu.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Hinsyu.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Hinsyu.DropDown.AllowResize = False
+        Me.cboEditor_Hinsyu.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_Hinsyu.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Hinsyu.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_Hinsyu.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Hinsyu.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Hinsyu.ListHeaderPane.Visible = False
+        Me.cboEditor_Hinsyu.Location = New System.Drawing.Point(725, 90)
+        Me.cboEditor_Hinsyu.Name = "cboEditor_Hinsyu"
+        Me.cboEditor_Hinsyu.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Hinsyu.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_Hinsyu.Spin.AllowSpin = False
+        Me.cboEditor_Hinsyu.TabIndex = 7
+        Me.cboEditor_Hinsyu.Visible = False
+        '
+        'cboEditor_Denku
+        '
+        Me.cboEditor_Denku.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.cboEditor_Denku.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.cboEditor_Denku.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cboEditor_Denku.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Denku.DisabledForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Denku.DropDown.AllowResize = False
+        Me.cboEditor_Denku.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboEditor_Denku.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.cboEditor_Denku.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.cboEditor_Denku.ListDisabledItemStyle.BackColor = System.Drawing.Color.PaleGreen
+        Me.cboEditor_Denku.ListDisabledItemStyle.ForeColor = System.Drawing.Color.Black
+        Me.cboEditor_Denku.ListHeaderPane.Visible = False
+        Me.cboEditor_Denku.Location = New System.Drawing.Point(587, 90)
+        Me.cboEditor_Denku.Name = "cboEditor_Denku"
+        Me.cboEditor_Denku.Padding = New System.Windows.Forms.Padding(1, 0, 1, 1)
+        Me.cboEditor_Denku.Size = New System.Drawing.Size(58, 19)
+        Me.cboEditor_Denku.Spin.AllowSpin = False
+        Me.cboEditor_Denku.TabIndex = 5
+        Me.cboEditor_Denku.Visible = False
+        '
+        'txtEditorYmd
+        '
+        Me.txtEditorYmd.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtEditorYmd.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorYmd.ContentAlignment = System.Drawing.ContentAlignment.MiddleCenter
+        Me.txtEditorYmd.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.txtEditorYmd.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorYmd.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorYmd.HighlightText = GrapeCity.Win.Editors.HighlightText.Cell
+        Me.txtEditorYmd.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtEditorYmd.Location = New System.Drawing.Point(471, 90)
+        Me.txtEditorYmd.Name = "txtEditorYmd"
+        Me.txtEditorYmd.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtEditorYmd.orgMaxValue = "9999/12/31"
+        Me.txtEditorYmd.orgMinValue = "0001/01/01"
+        Me.txtEditorYmd.PromptChar = Global.Microsoft.VisualBasic.ChrW(32)
+        Me.txtEditorYmd.Size = New System.Drawing.Size(97, 19)
+        Me.txtEditorYmd.Spin.AllowSpin = False
+        Me.txtEditorYmd.TabIndex = 4
+        Me.txtEditorYmd.Value = New Date(2010, 6, 11, 12, 0, 0, 0)
+        Me.txtEditorYmd.Visible = False
+        '
+        'txtEditorNum
+        '
+        Me.txtEditorNum.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtEditorNum.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorNum.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtEditorNum.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.txtEditorNum.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorNum.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorNum.HighlightText = True
+        Me.txtEditorNum.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtEditorNum.Location = New System.Drawing.Point(345, 90)
+        Me.txtEditorNum.Name = "txtEditorNum"
+        Me.txtEditorNum.orgDisableArrowKeys = True
+        Me.txtEditorNum.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtEditorNum.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtEditorNum.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtEditorNum.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton9})
+        Me.txtEditorNum.Size = New System.Drawing.Size(109, 19)
+        Me.txtEditorNum.Spin.AllowSpin = False
+        Me.txtEditorNum.TabIndex = 3
+        Me.txtEditorNum.Value = New Decimal(New Integer() {999999999, 0, 0, 0})
+        Me.txtEditorNum.Visible = False
+        '
+        'DropDownButton9
+        '
+        Me.DropDownButton9.Name = "DropDownButton9"
+        '
+        'txtEditorStr_Nm
+        '
+        Me.txtEditorStr_Nm.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtEditorStr_Nm.AcceptsTabChar = GrapeCity.Win.Editors.TabCharMode.Convert
+        Me.txtEditorStr_Nm.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.txtEditorStr_Nm.ContentAlignment = System.Drawing.ContentAlignment.MiddleLeft
+        Me.txtEditorStr_Nm.DisabledBackColor = System.Drawing.Color.PaleGreen
+        Me.txtEditorStr_Nm.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtEditorStr_Nm.Ellipsis = GrapeCity.Win.Editors.EllipsisMode.EndEllipsis
+        Me.txtEditorStr_Nm.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtEditorStr_Nm.HighlightText = True
+        Me.txtEditorStr_Nm.Location = New System.Drawing.Point(235, 90)
+        Me.txtEditorStr_Nm.MaxLengthUnit = GrapeCity.Win.Editors.LengthUnit.Byte
+        Me.txtEditorStr_Nm.Name = "txtEditorStr_Nm"
+        Me.txtEditorStr_Nm.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton8})
+        Me.txtEditorStr_Nm.Size = New System.Drawing.Size(101, 19)
+        Me.txtEditorStr_Nm.TabIndex = 2
+        Me.txtEditorStr_Nm.Text = "ＫＫＫＫＱ"
+        Me.txtEditorStr_Nm.Visible = False
+        '
+        'DropDownButton8
+        '
+        Me.DropDownButton8.Name = "DropDownButton8"
+        '
+        'spd1
+        '
+        Me.spd1.AccessibleDescription = "spd1, Main, Row 0, Column 0"
+        Me.spd1.AllowUserZoom = False
+        Me.spd1.AutoClipboard = False
+        Me.spd1.BackColor = System.Drawing.Color.LightSkyBlue
+        Me.spd1.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.spd1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.spd1.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.spd1.Location = New System.Drawing.Point(0, 0)
+        Me.spd1.Name = "spd1"
+        Me.spd1.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.spd1.SelectionBlockOptions = FarPoint.Win.Spread.SelectionBlockOptions.None
+        Me.spd1.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spd1_Main})
+        Me.spd1.Size = New System.Drawing.Size(1276, 145)
+        Me.spd1.TabIndex = 99
+        Me.spd1.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        Me.spd1.SetViewportLeftColumn(0, 0, 4)
+        Me.spd1.SetActiveViewport(0, 0, -1)
+        '
+        'spd1_Main
+        '
+        Me.spd1_Main.Reset()
+        Me.spd1_Main.SheetName = "Main"
+        '   Formula related properties
+        Me.spd1_Main.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.A1
+        Me.spd1_Main.ColumnCount = 56
+        Me.spd1_Main.ColumnHeader.RowCount = 2
+        Me.spd1_Main.RowCount = 48
+        Me.spd1_Main.ActiveSkin = New FarPoint.Win.Spread.SheetSkin("FKMultiLineSkin", System.Drawing.SystemColors.AppWorkspace, System.Drawing.Color.White, System.Drawing.Color.Black, System.Drawing.Color.LightGray, FarPoint.Win.Spread.GridLines.Both, System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer)), System.Drawing.Color.Empty, System.Drawing.Color.Black, System.Drawing.Color.Empty, System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(51, Byte), Integer), CType(CType(51, Byte), Integer)), System.Drawing.Color.White, System.Drawing.Color.Empty, System.Drawing.Color.Empty, False, False, False, False, False, True, False, True, "HeaderDefault", "HeaderDefault", "HeaderDefault", "DataAreaDefault", "HeaderDefault")
+        Me.spd1_Main.Cells.Get(0, 0).CellType = FpCellType1
+        Me.spd1_Main.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 0).RowSpan = 2
+        Me.spd1_Main.Cells.Get(0, 0).Value = False
+        Me.spd1_Main.Cells.Get(0, 0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 1).Value = "XXXXXXXXX▼"
+        Me.spd1_Main.Cells.Get(0, 2).CellType = FpCellType2
+        Me.spd1_Main.Cells.Get(0, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(0, 2).Locked = True
+        Me.spd1_Main.Cells.Get(0, 2).Value = "ＫＫＫ ▼"
+        Me.spd1_Main.Cells.Get(0, 3).CellType = FpCellType3
+        Me.spd1_Main.Cells.Get(0, 3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(0, 3).Value = "XXXXQXXXXQXXXX ▼"
+        Me.spd1_Main.Cells.Get(0, 4).CellType = FpCellType4
+        Me.spd1_Main.Cells.Get(0, 4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(0, 4).Value = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(0, 5).CellType = FpCellType5
+        Me.spd1_Main.Cells.Get(0, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(0, 5).Value = "XXXXXXXXXQXXXX ▼"
+        Me.spd1_Main.Cells.Get(0, 6).CellType = FpCellType6
+        Me.spd1_Main.Cells.Get(0, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(0, 6).Value = "XXXXXXXXXQXX"
+        Me.spd1_Main.Cells.Get(0, 6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 7).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(0, 7).CellType = FpCellType7
+        Me.spd1_Main.Cells.Get(0, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(0, 8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 8).Value = "X"
+        Me.spd1_Main.Cells.Get(0, 8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 9).CellType = FpCellType8
+        Me.spd1_Main.Cells.Get(0, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 9).Value = "9,999,999.9999"
+        Me.spd1_Main.Cells.Get(0, 10).CellType = FpCellType9
+        Me.spd1_Main.Cells.Get(0, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 10).Value = "9,999,999.9999"
+        Me.spd1_Main.Cells.Get(0, 11).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(0, 11).CellType = FpCellType10
+        Me.spd1_Main.Cells.Get(0, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(0, 11).Value = "ＫＫ"
+        FpCellType11.DecimalPlaces = 0
+        FpCellType11.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 12).CellType = FpCellType11
+        Me.spd1_Main.Cells.Get(0, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 12).Value = 999999999
+        FpCellType12.DecimalPlaces = 4
+        FpCellType12.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 13).CellType = FpCellType12
+        Me.spd1_Main.Cells.Get(0, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 13).Value = 9999999.9999R
+        FpCellType13.DecimalPlaces = 0
+        FpCellType13.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 14).CellType = FpCellType13
+        Me.spd1_Main.Cells.Get(0, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 14).Value = 999999999
+        Me.spd1_Main.Cells.Get(0, 15).CellType = FpCellType14
+        Me.spd1_Main.Cells.Get(0, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(0, 15).Value = "ＫＫＫＫＱＫＫＫＫＱ▼"
+        Me.spd1_Main.Cells.Get(0, 16).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(0, 16).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 16).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 17).CellType = FpCellType15
+        Me.spd1_Main.Cells.Get(0, 17).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 17).Value = False
+        Me.spd1_Main.Cells.Get(0, 17).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(0, 18).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        FpCellType16.DecimalPlaces = 0
+        FpCellType16.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(0, 18).CellType = FpCellType16
+        Me.spd1_Main.Cells.Get(0, 18).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(0, 18).Value = 999999999
+        Me.spd1_Main.Cells.Get(1, 1).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(1, 1).Value = 999
+        Me.spd1_Main.Cells.Get(1, 2).CellType = FpCellType17
+        Me.spd1_Main.Cells.Get(1, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 2).Locked = True
+        Me.spd1_Main.Cells.Get(1, 3).CellType = FpCellType18
+        Me.spd1_Main.Cells.Get(1, 3).ColumnSpan = 2
+        Me.spd1_Main.Cells.Get(1, 3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(1, 3).Value = "ＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(1, 5).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(1, 5).CellType = FpCellType19
+        Me.spd1_Main.Cells.Get(1, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.General
+        Me.spd1_Main.Cells.Get(1, 5).Locked = True
+        Me.spd1_Main.Cells.Get(1, 5).Value = "ＫＫＫＫＫ"
+        Me.spd1_Main.Cells.Get(1, 6).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(1, 6).CellType = FpCellType20
+        Me.spd1_Main.Cells.Get(1, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 6).Value = "9999999999"
+        Me.spd1_Main.Cells.Get(1, 6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 7).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.spd1_Main.Cells.Get(1, 7).CellType = FpCellType21
+        Me.spd1_Main.Cells.Get(1, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 7).Value = "YYYY/MM/DD ▼"
+        Me.spd1_Main.Cells.Get(1, 8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 8).Value = "X"
+        Me.spd1_Main.Cells.Get(1, 8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 9).CellType = FpCellType22
+        Me.spd1_Main.Cells.Get(1, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 9).Value = "9,999,999.9999"
+        Me.spd1_Main.Cells.Get(1, 10).CellType = FpCellType23
+        Me.spd1_Main.Cells.Get(1, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 10).Value = "9,999,999.9999"
+        Me.spd1_Main.Cells.Get(1, 11).CellType = FpCellType24
+        Me.spd1_Main.Cells.Get(1, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(1, 11).Value = "ＫＫ ▼"
+        FpCellType25.DecimalPlaces = 0
+        FpCellType25.MaximumValue = 99999999999.99R
+        FpCellType25.MinimumValue = -99999999999.99R
+        FpCellType25.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(1, 12).CellType = FpCellType25
+        Me.spd1_Main.Cells.Get(1, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 12).Value = 99999999999.0R
+        Me.spd1_Main.Cells.Get(1, 13).CellType = FpCellType26
+        Me.spd1_Main.Cells.Get(1, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 13).Value = "9,999,999.9999 ▼"
+        FpCellType27.DecimalPlaces = 0
+        FpCellType27.MaximumValue = 99999999999.99R
+        FpCellType27.MinimumValue = -99999999999.99R
+        FpCellType27.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(1, 14).CellType = FpCellType27
+        Me.spd1_Main.Cells.Get(1, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Cells.Get(1, 14).Value = 99999999999.0R
+        Me.spd1_Main.Cells.Get(1, 15).CellType = FpCellType28
+        Me.spd1_Main.Cells.Get(1, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(1, 15).Value = "ＫＫＫＫＱＫＫＫＫＱ"
+        Me.spd1_Main.Cells.Get(1, 16).CellType = FpCellType29
+        Me.spd1_Main.Cells.Get(1, 16).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 16).Value = False
+        Me.spd1_Main.Cells.Get(1, 16).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Cells.Get(1, 17).CellType = FpCellType30
+        Me.spd1_Main.Cells.Get(1, 17).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Cells.Get(1, 17).Value = "ＫＫ ▼"
+        Me.spd1_Main.Cells.Get(1, 18).BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        FpCellType31.DecimalPlaces = 0
+        FpCellType31.MaximumValue = 99999999999.99R
+        FpCellType31.MinimumValue = -99999999999.99R
+        FpCellType31.ShowSeparator = True
+        Me.spd1_Main.Cells.Get(1, 18).CellType = FpCellType31
+        Me.spd1_Main.Cells.Get(1, 18).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.ColumnFooter.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnFooter.DefaultStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooter.DefaultStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooter.DefaultStyle.Locked = False
+        Me.spd1_Main.ColumnFooter.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnFooter.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnFooter.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.Locked = False
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnFooterSheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).RowSpan = 2
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).Value = "削除"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 1).Value = "受注No"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).Value = "伝区"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).Value = "商品コード"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 3).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).Value = "型番・規格"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 4).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).Value = "倉庫ｺｰﾄﾞ"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 5).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 6).Value = "LOTNo"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 8).Value = "原"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).Value = "入数"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 9).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).Value = "売上重量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 10).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 11).Value = "重単"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 11).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 12).Value = "外貨単価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 12).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 13).Value = "売上原単価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 13).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 14).Value = "売上原価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 14).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 15).Value = "備考１"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 15).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 16).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 16).Value = " "
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 16).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 17).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 17).Value = "ﾏｰｸ"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 17).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 18).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 18).Value = "配賦後原価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 18).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 19).Value = "受注ﾃﾞｰﾀno"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 20).Value = "Ｊ明細SEQ"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 21).Value = "伝区"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 22).Value = "課税CD"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 23).Value = "税率区分"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 24).Value = C_URI_DENPYOUZEI_HINMEI
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 25).Value = "明細原価消費税"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 26).Value = "出荷区分"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 27).Value = "別出荷数量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 28).Value = "別出荷金額"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 29).Value = "受注重量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 30).Value = "商事業所"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 31).Value = "重量必須"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 32).Value = "標準入数"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 33).Value = "原計法"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 34).Value = "償予数"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 35).Value = "標準原価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(0, 36).Value = "倉移平"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 1).Value = "受注行No"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 2).Value = " "
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 3).ColumnSpan = 2
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 3).Value = "品名"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 3).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 5).BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 5).Value = "倉庫略名"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 5).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 6).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 6).Value = "LOT連番"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 6).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 7).BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 7).Value = "賞味期限"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 8).BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 8).Value = "単"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 9).Value = C_TANKAFL_NM_CASE
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 9).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 10).Value = "売上数量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 10).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 11).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 11).Value = "単位"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 11).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 12).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 12).Value = "外貨金額"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 12).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 13).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 13).Value = "売上単価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 13).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 14).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 14).Value = "売上金額"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 14).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 15).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 15).Value = "備考２"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 15).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 16).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 16).Value = "再不"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 16).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 17).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 17).Value = "税区分"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 17).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 18).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 18).Value = "配賦金額"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 18).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 19).Value = "受注ｶｳﾝﾀ"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 20).Value = "U明細SEQ"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 21).Value = "倉事業所"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 22).Value = "税率"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 23).Value = "税抜"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 24).Value = "税抜原価"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 25).Value = "　"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 26).Value = "別出荷件数"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 27).Value = "別出荷重量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 28).Value = "受注数量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 29).Value = "受注金額"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 30).Value = "LOT区分"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 31).Value = "単位重量"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 32).Value = "在管否"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 33).Value = "予数管要"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 34).Value = "　"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 35).Value = "最終仕入"
+        Me.spd1_Main.ColumnHeader.Cells.Get(1, 36).Value = "LOT原価"
+        Me.spd1_Main.ColumnHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        Me.spd1_Main.ColumnHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.ColumnHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.ColumnHeader.DefaultStyle.Locked = False
+        Me.spd1_Main.ColumnHeader.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.ColumnHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        Me.spd1_Main.ColumnHeader.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        Me.spd1_Main.ColumnHeader.Rows.Get(0).Height = 21.0!
+        Me.spd1_Main.ColumnHeader.Rows.Get(1).Height = 21.0!
+        Me.spd1_Main.Columns.Get(0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(0).Width = 30.0!
+        Me.spd1_Main.Columns.Get(1).Label = "受注行No"
+        Me.spd1_Main.Columns.Get(1).Width = 91.0!
+        Me.spd1_Main.Columns.Get(2).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Columns.Get(2).Label = " "
+        Me.spd1_Main.Columns.Get(2).Locked = False
+        Me.spd1_Main.Columns.Get(2).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(2).Width = 70.0!
+        Me.spd1_Main.Columns.Get(3).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.Columns.Get(3).Label = "品名"
+        Me.spd1_Main.Columns.Get(3).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(3).Width = 140.0!
+        Me.spd1_Main.Columns.Get(4).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(4).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(4).Width = 150.0!
+        Me.spd1_Main.Columns.Get(5).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(5).Label = "倉庫略名"
+        Me.spd1_Main.Columns.Get(5).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(5).Width = 85.0!
+        Me.spd1_Main.Columns.Get(6).Label = "LOT連番"
+        Me.spd1_Main.Columns.Get(6).Width = 90.0!
+        Me.spd1_Main.Columns.Get(7).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(7).Label = "賞味期限"
+        Me.spd1_Main.Columns.Get(7).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(7).Width = 94.0!
+        Me.spd1_Main.Columns.Get(8).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Left
+        Me.spd1_Main.Columns.Get(8).Label = "単"
+        Me.spd1_Main.Columns.Get(8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Top
+        Me.spd1_Main.Columns.Get(8).Width = 30.0!
+        Me.spd1_Main.Columns.Get(9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(9).Label = C_TANKAFL_NM_CASE
+        Me.spd1_Main.Columns.Get(9).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(10).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
+        Me.spd1_Main.Columns.Get(10).Label = "売上数量"
+        Me.spd1_Main.Columns.Get(10).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Columns.Get(10).Width = 100.0!
+        Me.spd1_Main.Columns.Get(11).Label = "単位"
+        Me.spd1_Main.Columns.Get(11).Width = 55.0!
+        Me.spd1_Main.Columns.Get(12).Label = "外貨金額"
+        Me.spd1_Main.Columns.Get(12).Locked = True
+        Me.spd1_Main.Columns.Get(12).Width = 100.0!
+        Me.spd1_Main.Columns.Get(13).Label = "売上単価"
+        Me.spd1_Main.Columns.Get(13).Width = 110.0!
+        Me.spd1_Main.Columns.Get(14).Label = "売上金額"
+        Me.spd1_Main.Columns.Get(14).Width = 100.0!
+        Me.spd1_Main.Columns.Get(15).Label = "備考２"
+        Me.spd1_Main.Columns.Get(15).Width = 153.0!
+        Me.spd1_Main.Columns.Get(16).Label = "再不"
+        Me.spd1_Main.Columns.Get(16).Width = 45.0!
+        Me.spd1_Main.Columns.Get(18).Label = "配賦金額"
+        Me.spd1_Main.Columns.Get(18).Width = 100.0!
+        Me.spd1_Main.Columns.Get(19).Label = "受注ｶｳﾝﾀ"
+        Me.spd1_Main.Columns.Get(19).Width = 74.0!
+        Me.spd1_Main.Columns.Get(20).Label = "U明細SEQ"
+        Me.spd1_Main.Columns.Get(20).Width = 79.0!
+        Me.spd1_Main.Columns.Get(25).Label = "　"
+        Me.spd1_Main.Columns.Get(25).Width = 83.0!
+        Me.spd1_Main.DefaultStyle.BackColor = System.Drawing.Color.White
+        Me.spd1_Main.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.DefaultStyle.Locked = False
+        Me.spd1_Main.DefaultStyle.Parent = "DataAreaDefault"
+        Me.spd1_Main.FilterBar.DefaultStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBar.DefaultStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBar.DefaultStyle.Locked = False
+        Me.spd1_Main.FilterBar.DefaultStyle.Parent = "FilterBarEnhanced"
+        Me.spd1_Main.FilterBar.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.FilterBarHeaderStyle.BackColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBarHeaderStyle.ForeColor = System.Drawing.Color.Empty
+        Me.spd1_Main.FilterBarHeaderStyle.Locked = False
+        Me.spd1_Main.FilterBarHeaderStyle.Parent = "RowHeaderEnhanced"
+        Me.spd1_Main.FilterBarHeaderStyle.VisualStyles = FarPoint.Win.VisualStyles.Off
+        Me.spd1_Main.FrozenColumnCount = 4
+        Me.spd1_Main.Protect = True
+        Me.spd1_Main.RowHeader.Cells.Get(0, 0).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.RowHeader.Cells.Get(0, 0).RowSpan = 2
+        Me.spd1_Main.RowHeader.Columns.Default.Resizable = False
+        Me.spd1_Main.RowHeader.Columns.Default.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        Me.spd1_Main.RowHeader.Columns.Get(0).Width = 36.0!
+        Me.spd1_Main.RowHeader.DefaultStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.RowHeader.DefaultStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.RowHeader.DefaultStyle.HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Right
+        Me.spd1_Main.RowHeader.DefaultStyle.Locked = False
+        Me.spd1_Main.RowHeader.DefaultStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.RowHeader.DefaultStyle.VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.RowHeader.DefaultStyle.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        Me.spd1_Main.RowHeader.Rows.Default.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        Me.spd1_Main.Rows.Get(0).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.Rows.Get(1).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
+        Me.spd1_Main.SelectionPolicy = FarPoint.Win.Spread.Model.SelectionPolicy.Single
+        Me.spd1_Main.SheetCornerStyle.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.spd1_Main.SheetCornerStyle.ForeColor = System.Drawing.Color.Black
+        Me.spd1_Main.SheetCornerStyle.Locked = False
+        Me.spd1_Main.SheetCornerStyle.Parent = "HeaderDefault"
+        Me.spd1_Main.SheetCornerStyle.VisualStyles = FarPoint.Win.VisualStyles.[On]
+        '
+        'pnlBd_Total
+        '
+        Me.pnlBd_Total.BackColor = System.Drawing.Color.Transparent
+        Me.pnlBd_Total.Controls.Add(Me.lblZeiOffGokeiKin)
+        Me.pnlBd_Total.Controls.Add(Me.lblZeiOffGokeiKin_Title)
+        Me.pnlBd_Total.Controls.Add(Me.txtNebiki)
+        Me.pnlBd_Total.Controls.Add(Me.lblNebiki_Title)
+        Me.pnlBd_Total.Controls.Add(Me.txtZeiSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblGokeiGaika)
+        Me.pnlBd_Total.Controls.Add(Me.lblGokeiKin)
+        Me.pnlBd_Total.Controls.Add(Me.lblGokeiGaika_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblGokeiKin_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblZeiSum_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblInpKinSum)
+        Me.pnlBd_Total.Controls.Add(Me.lblInpKinSum_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariRitu)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariRitu_Title)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariGak)
+        Me.pnlBd_Total.Controls.Add(Me.lblArariGak_Title)
+        Me.pnlBd_Total.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.pnlBd_Total.Location = New System.Drawing.Point(3, 161)
+        Me.pnlBd_Total.Name = "pnlBd_Total"
+        Me.pnlBd_Total.Size = New System.Drawing.Size(1276, 40)
+        Me.pnlBd_Total.TabIndex = 1
+        '
+        'lblZeiOffGokeiKin
+        '
+        Me.lblZeiOffGokeiKin.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblZeiOffGokeiKin.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblZeiOffGokeiKin.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiOffGokeiKin.Location = New System.Drawing.Point(397, 20)
+        Me.lblZeiOffGokeiKin.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblZeiOffGokeiKin.Name = "lblZeiOffGokeiKin"
+        Me.lblZeiOffGokeiKin.Size = New System.Drawing.Size(110, 19)
+        Me.lblZeiOffGokeiKin.TabIndex = 18
+        Me.lblZeiOffGokeiKin.Text = "999,999,999"
+        Me.lblZeiOffGokeiKin.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblZeiOffGokeiKin_Title
+        '
+        Me.lblZeiOffGokeiKin_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblZeiOffGokeiKin_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblZeiOffGokeiKin_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiOffGokeiKin_Title.Location = New System.Drawing.Point(397, 1)
+        Me.lblZeiOffGokeiKin_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblZeiOffGokeiKin_Title.Name = "lblZeiOffGokeiKin_Title"
+        Me.lblZeiOffGokeiKin_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblZeiOffGokeiKin_Title.TabIndex = 17
+        Me.lblZeiOffGokeiKin_Title.Text = "税抜合計"
+        Me.lblZeiOffGokeiKin_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtNebiki
+        '
+        Me.txtNebiki.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtNebiki.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtNebiki.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtNebiki.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtNebiki.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtNebiki.HighlightText = True
+        Me.txtNebiki.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtNebiki.Location = New System.Drawing.Point(286, 20)
+        Me.txtNebiki.Name = "txtNebiki"
+        Me.txtNebiki.orgDisableArrowKeys = False
+        Me.txtNebiki.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtNebiki.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtNebiki.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtNebiki.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton2})
+        Me.txtNebiki.Size = New System.Drawing.Size(110, 19)
+        Me.txtNebiki.Spin.Wrap = False
+        Me.txtNebiki.TabIndex = 13
+        Me.txtNebiki.Value = New Decimal(New Integer() {99999999, 0, 0, 0})
+        '
+        'DropDownButton2
+        '
+        Me.DropDownButton2.Name = "DropDownButton2"
+        '
+        'lblNebiki_Title
+        '
+        Me.lblNebiki_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblNebiki_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblNebiki_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblNebiki_Title.Location = New System.Drawing.Point(286, 1)
+        Me.lblNebiki_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblNebiki_Title.Name = "lblNebiki_Title"
+        Me.lblNebiki_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblNebiki_Title.TabIndex = 16
+        Me.lblNebiki_Title.Text = "値引き"
+        Me.lblNebiki_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'txtZeiSum
+        '
+        Me.txtZeiSum.AcceptsCrLf = GrapeCity.Win.Editors.CrLfMode.Delete
+        Me.txtZeiSum.ContentAlignment = System.Drawing.ContentAlignment.MiddleRight
+        Me.txtZeiSum.DisabledBackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.txtZeiSum.DisabledForeColor = System.Drawing.Color.Black
+        Me.txtZeiSum.FlatStyle = GrapeCity.Win.Editors.FlatStyleEx.Flat
+        Me.txtZeiSum.HighlightText = True
+        Me.txtZeiSum.ImeMode = System.Windows.Forms.ImeMode.Disable
+        Me.txtZeiSum.Location = New System.Drawing.Point(508, 20)
+        Me.txtZeiSum.Name = "txtZeiSum"
+        Me.txtZeiSum.orgDisableArrowKeys = False
+        Me.txtZeiSum.orgInvalidValueAction = GrapeCity.Win.Editors.ValueProcessOption.[Default]
+        Me.txtZeiSum.orgMaxValue = New Decimal(New Integer() {-1, -1, -1, 0})
+        Me.txtZeiSum.orgMinValue = New Decimal(New Integer() {-1, -1, -1, -2147483648})
+        Me.txtZeiSum.SideButtons.AddRange(New GrapeCity.Win.Editors.SideButtonBase() {Me.DropDownButton10})
+        Me.txtZeiSum.Size = New System.Drawing.Size(110, 19)
+        Me.txtZeiSum.Spin.Wrap = False
+        Me.txtZeiSum.TabIndex = 14
+        Me.txtZeiSum.Value = New Decimal(New Integer() {99999999, 0, 0, 0})
+        '
+        'DropDownButton10
+        '
+        Me.DropDownButton10.Name = "DropDownButton10"
+        '
+        'lblGokeiGaika
+        '
+        Me.lblGokeiGaika.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblGokeiGaika.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblGokeiGaika.ForeColor = System.Drawing.Color.Black
+        Me.lblGokeiGaika.Location = New System.Drawing.Point(775, 20)
+        Me.lblGokeiGaika.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblGokeiGaika.Name = "lblGokeiGaika"
+        Me.lblGokeiGaika.Size = New System.Drawing.Size(110, 19)
+        Me.lblGokeiGaika.TabIndex = 15
+        Me.lblGokeiGaika.Text = "999,999,999"
+        Me.lblGokeiGaika.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblGokeiKin
+        '
+        Me.lblGokeiKin.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblGokeiKin.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblGokeiKin.ForeColor = System.Drawing.Color.Black
+        Me.lblGokeiKin.Location = New System.Drawing.Point(619, 20)
+        Me.lblGokeiKin.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblGokeiKin.Name = "lblGokeiKin"
+        Me.lblGokeiKin.Size = New System.Drawing.Size(110, 19)
+        Me.lblGokeiKin.TabIndex = 15
+        Me.lblGokeiKin.Text = "999,999,999"
+        Me.lblGokeiKin.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblGokeiGaika_Title
+        '
+        Me.lblGokeiGaika_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblGokeiGaika_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblGokeiGaika_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblGokeiGaika_Title.Location = New System.Drawing.Point(775, 1)
+        Me.lblGokeiGaika_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblGokeiGaika_Title.Name = "lblGokeiGaika_Title"
+        Me.lblGokeiGaika_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblGokeiGaika_Title.TabIndex = 14
+        Me.lblGokeiGaika_Title.Text = "外貨合計額"
+        Me.lblGokeiGaika_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblGokeiKin_Title
+        '
+        Me.lblGokeiKin_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblGokeiKin_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblGokeiKin_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblGokeiKin_Title.Location = New System.Drawing.Point(619, 1)
+        Me.lblGokeiKin_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblGokeiKin_Title.Name = "lblGokeiKin_Title"
+        Me.lblGokeiKin_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblGokeiKin_Title.TabIndex = 14
+        Me.lblGokeiKin_Title.Text = "合計金額"
+        Me.lblGokeiKin_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblZeiSum_Title
+        '
+        Me.lblZeiSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblZeiSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblZeiSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblZeiSum_Title.Location = New System.Drawing.Point(508, 1)
+        Me.lblZeiSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblZeiSum_Title.Name = "lblZeiSum_Title"
+        Me.lblZeiSum_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblZeiSum_Title.TabIndex = 12
+        Me.lblZeiSum_Title.Text = "外税計"
+        Me.lblZeiSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblInpKinSum
+        '
+        Me.lblInpKinSum.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblInpKinSum.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblInpKinSum.ForeColor = System.Drawing.Color.Black
+        Me.lblInpKinSum.Location = New System.Drawing.Point(175, 20)
+        Me.lblInpKinSum.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblInpKinSum.Name = "lblInpKinSum"
+        Me.lblInpKinSum.Size = New System.Drawing.Size(110, 19)
+        Me.lblInpKinSum.TabIndex = 11
+        Me.lblInpKinSum.Text = "999,999,999"
+        Me.lblInpKinSum.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblInpKinSum_Title
+        '
+        Me.lblInpKinSum_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblInpKinSum_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblInpKinSum_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblInpKinSum_Title.Location = New System.Drawing.Point(175, 1)
+        Me.lblInpKinSum_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblInpKinSum_Title.Name = "lblInpKinSum_Title"
+        Me.lblInpKinSum_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblInpKinSum_Title.TabIndex = 10
+        Me.lblInpKinSum_Title.Text = "金額計"
+        Me.lblInpKinSum_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblArariRitu
+        '
+        Me.lblArariRitu.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblArariRitu.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariRitu.ForeColor = System.Drawing.Color.Black
+        Me.lblArariRitu.Location = New System.Drawing.Point(110, 20)
+        Me.lblArariRitu.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblArariRitu.Name = "lblArariRitu"
+        Me.lblArariRitu.Size = New System.Drawing.Size(40, 19)
+        Me.lblArariRitu.TabIndex = 9
+        Me.lblArariRitu.Text = "999%"
+        Me.lblArariRitu.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblArariRitu_Title
+        '
+        Me.lblArariRitu_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblArariRitu_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariRitu_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblArariRitu_Title.Location = New System.Drawing.Point(110, 1)
+        Me.lblArariRitu_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblArariRitu_Title.Name = "lblArariRitu_Title"
+        Me.lblArariRitu_Title.Size = New System.Drawing.Size(40, 19)
+        Me.lblArariRitu_Title.TabIndex = 8
+        Me.lblArariRitu_Title.Text = "率"
+        Me.lblArariRitu_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblArariGak
+        '
+        Me.lblArariGak.BackColor = System.Drawing.Color.FromArgb(CType(CType(219, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(150, Byte), Integer))
+        Me.lblArariGak.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariGak.ForeColor = System.Drawing.Color.Black
+        Me.lblArariGak.Location = New System.Drawing.Point(0, 20)
+        Me.lblArariGak.Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
+        Me.lblArariGak.Name = "lblArariGak"
+        Me.lblArariGak.Size = New System.Drawing.Size(110, 19)
+        Me.lblArariGak.TabIndex = 7
+        Me.lblArariGak.Text = "999,999,999"
+        Me.lblArariGak.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblArariGak_Title
+        '
+        Me.lblArariGak_Title.BackColor = System.Drawing.Color.FromArgb(CType(CType(153, Byte), Integer), CType(CType(221, Byte), Integer), CType(CType(187, Byte), Integer))
+        Me.lblArariGak_Title.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblArariGak_Title.ForeColor = System.Drawing.Color.Black
+        Me.lblArariGak_Title.Location = New System.Drawing.Point(0, 1)
+        Me.lblArariGak_Title.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.lblArariGak_Title.Name = "lblArariGak_Title"
+        Me.lblArariGak_Title.Size = New System.Drawing.Size(110, 19)
+        Me.lblArariGak_Title.TabIndex = 6
+        Me.lblArariGak_Title.Text = "粗利"
+        Me.lblArariGak_Title.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'lblMode
+        '
+        Me.lblMode.BackColor = System.Drawing.Color.MediumSeaGreen
+        Me.lblMode.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me.lblMode.ForeColor = System.Drawing.Color.White
+        Me.lblMode.Location = New System.Drawing.Point(457, 15)
+        Me.lblMode.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblMode.Name = "lblMode"
+        Me.lblMode.Size = New System.Drawing.Size(80, 19)
+        Me.lblMode.TabIndex = 3
+        Me.lblMode.Text = "新規伝票"
+        Me.lblMode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'mnuSpd
+        '
+        Me.mnuSpd.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.mnuSpd.ImageScalingSize = New System.Drawing.Size(20, 20)
+        Me.mnuSpd.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRowIns, Me.mnuRowUp, Me.mnuRowDown, Me.ToolStripSeparator1, Me.mnuHint})
+        Me.mnuSpd.Name = "ContextMenuStrip1"
+        Me.mnuSpd.Size = New System.Drawing.Size(149, 98)
+        '
+        'mnuRowIns
+        '
+        Me.mnuRowIns.Name = "mnuRowIns"
+        Me.mnuRowIns.Size = New System.Drawing.Size(148, 22)
+        Me.mnuRowIns.Text = "行の挿入"
+        Me.mnuRowIns.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'mnuRowUp
+        '
+        Me.mnuRowUp.Name = "mnuRowUp"
+        Me.mnuRowUp.Size = New System.Drawing.Size(148, 22)
+        Me.mnuRowUp.Text = "行を上に移動"
+        Me.mnuRowUp.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'mnuRowDown
+        '
+        Me.mnuRowDown.Name = "mnuRowDown"
+        Me.mnuRowDown.Size = New System.Drawing.Size(148, 22)
+        Me.mnuRowDown.Text = "行を下に移動"
+        Me.mnuRowDown.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(145, 6)
+        '
+        'mnuHint
+        '
+        Me.mnuHint.Name = "mnuHint"
+        Me.mnuHint.Size = New System.Drawing.Size(148, 22)
+        Me.mnuHint.Text = "入力ヒント"
+        Me.mnuHint.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblDenpyoInfo
+        '
+        Me.lblDenpyoInfo.ForeColor = System.Drawing.Color.Black
+        Me.lblDenpyoInfo.Location = New System.Drawing.Point(789, 3)
+        Me.lblDenpyoInfo.Margin = New System.Windows.Forms.Padding(0, 1, 0, 1)
+        Me.lblDenpyoInfo.Name = "lblDenpyoInfo"
+        Me.lblDenpyoInfo.Size = New System.Drawing.Size(295, 37)
+        Me.lblDenpyoInfo.TabIndex = 62
+        Me.lblDenpyoInfo.Text = "登録日時:9999/99/99 99:99:99" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "入力担当者："
+        Me.lblDenpyoInfo.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'FRM_D11_001
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.ClientSize = New System.Drawing.Size(1284, 593)
+        Me.Controls.Add(Me.pnlSetumei)
+        Me.Controls.Add(Me.pnlSokuden)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MinimumSize = New System.Drawing.Size(600, 557)
+        Me.Name = "FRM_D11_001"
+        Me.Text = C_GAMEN_NAME
+        Me.Controls.SetChildIndex(Me.pnlTitle, 0)
+        Me.Controls.SetChildIndex(Me.pnlFoot, 0)
+        Me.Controls.SetChildIndex(Me.pnlSokuden, 0)
+        Me.Controls.SetChildIndex(Me.pnlSetumei, 0)
+        Me.Controls.SetChildIndex(Me.pnl1, 0)
+        Me.pnlFoot.ResumeLayout(False)
+        Me.pnlTitle.ResumeLayout(False)
+        Me.pnlTitle.PerformLayout()
+        Me.pnl1.ResumeLayout(False)
+        Me.grpKey.ResumeLayout(False)
+        Me.pnlKey.ResumeLayout(False)
+        Me.pnlKey.PerformLayout()
+        CType(Me.txtJyuNo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTokskNm2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTokskNm1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboTaxProcFl, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTokskCd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDenNo, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.grpHd.ResumeLayout(False)
+        Me.pnlHd.ResumeLayout(False)
+        Me.pnlHdLine_10.ResumeLayout(False)
+        Me.pnlHdLine_10.PerformLayout()
+        CType(Me.txtTekiNm2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTekiNm1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTekiCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_9.ResumeLayout(False)
+        CType(Me.cboVesselNameTitle, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboTuka, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtRate, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_8.ResumeLayout(False)
+        CType(Me.txtTokskTno, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlGenkakeFl.ResumeLayout(False)
+        Me.pnlGenkakeFl.PerformLayout()
+        CType(Me.txtKenmei, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_6.ResumeLayout(False)
+        CType(Me.txtAdr3, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtNounyuGotantou, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtAdr4, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_4.ResumeLayout(False)
+        CType(Me.txtPostNo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtAdr2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtAdr1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_3.ResumeLayout(False)
+        CType(Me.txtFaxNo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtNounyuNm2, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTelNo, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtNounyuNm1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtNounyuCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_2.ResumeLayout(False)
+        Me.pnlHdLine_2.PerformLayout()
+        CType(Me.txtGotantou, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTanCd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlHdLine_1.ResumeLayout(False)
+        Me.pnlHdLine_1.PerformLayout()
+        CType(Me.txtHaitYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtTikuCd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtSimeYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtDenYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlSokuden.ResumeLayout(False)
+        Me.pnlSokuden.PerformLayout()
+        Me.pnlSetumei.ResumeLayout(False)
+        Me.grpBd.ResumeLayout(False)
+        Me.pnlBd_Spd.ResumeLayout(False)
+        CType(Me.cboEditor_TankaFl, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Bikou, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Kazei, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorStr_Cd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Tani, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Hinsyu, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.cboEditor_Denku, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorYmd, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorNum, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtEditorStr_Nm, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.spd1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.spd1_Main, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pnlBd_Total.ResumeLayout(False)
+        CType(Me.txtNebiki, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.txtZeiSum, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.mnuSpd.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

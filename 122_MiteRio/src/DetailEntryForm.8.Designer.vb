@@ -1,0 +1,4 @@
+Partial Class DetailEntryForm
+    Inherits System.Windows.Forms.Form
+
+End Class

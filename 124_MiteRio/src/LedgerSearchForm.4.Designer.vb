@@ -1,0 +1,4 @@
+Partial Class LedgerSearchForm
+    Inherits System.Windows.Forms.Form
+
+End Class

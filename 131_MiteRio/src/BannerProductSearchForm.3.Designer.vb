@@ -1,0 +1,4 @@
+Partial Class BannerProductSearchForm
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class CompletedGoodsLotForm
+    Inherits System.Windows.Forms.Form
+
+End Class

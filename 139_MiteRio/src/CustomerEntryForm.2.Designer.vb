@@ -1,0 +1,52 @@
+Partial Class CustomerEntryForm
+    Inherits MiteRio.BaseForm '<<---[Form]の基底クラスをBaseFormにする
+
+    Friend WithEvents lblCurrentName As System.Windows.Forms.Label
+    Friend WithEvents btnUrl As System.Windows.Forms.Button
+    Friend WithEvents btnMail As System.Windows.Forms.Button
+    Friend WithEvents bgWorkerKousin As System.ComponentModel.BackgroundWorker
+    Friend WithEvents txtItiranKm As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtBikou As MiteRio.Ctl_GcColorText
+    Friend WithEvents pnlSetumei As System.Windows.Forms.Panel
+    Friend WithEvents txtTokskBnrCd1 As MiteRio.Ctl_GcCdBox
+    Friend WithEvents SpecialBannerNameLabel1 As System.Windows.Forms.Label
+    Friend WithEvents cboTokskSyubetu As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents txtTokskKbn5 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtTokskKbn4 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtTokskKbn3 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtTokskKbn2 As MiteRio.Ctl_GcColorText
+    Friend WithEvents txtTokskKbn1 As MiteRio.Ctl_GcColorText
+    Friend WithEvents SequenceCodeBox As MiteRio.Ctl_GcCdBox
+    Friend WithEvents SequenceNameLabel As System.Windows.Forms.Label
+    Friend WithEvents lblSeiqSim As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents lblTokskKbn5 As System.Windows.Forms.Label
+    Friend WithEvents lblTokskKbn4 As System.Windows.Forms.Label
+    Friend WithEvents lblTokskKbn3 As System.Windows.Forms.Label
+    Friend WithEvents lblTokskKbn2 As System.Windows.Forms.Label
+    Friend WithEvents lblTokskKbn1 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents txtItiranNum As MiteRio.Ctl_GcColorNum
+    Friend WithEvents txtItiranDate As MiteRio.Ctl_GcColorDate
+    Friend WithEvents cboItiranCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboTaxProcFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboGenkakeFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents TaxRoundingFlagCombo As MiteRio.Ctl_GcColorCombo
+End Class

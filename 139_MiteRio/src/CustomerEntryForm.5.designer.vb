@@ -1,0 +1,52 @@
+Partial Class CustomerEntryForm
+    Inherits MiteRio.BaseForm
+
+    Friend WithEvents Label56 As Label
+    Friend WithEvents Label55 As Label
+    Friend WithEvents txtYsn_r_day As Ctl_GcColorDate
+    Friend WithEvents txtYsn_t_day As Ctl_GcColorDate
+    Friend WithEvents txtItiranYmd As Ctl_GcColorDate
+    Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
+    Friend WithEvents Label57 As Label
+    Friend WithEvents DropDownButton7 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents DropDownButton8 As GrapeCity.Win.Editors.DropDownButton
+    Friend WithEvents Label58 As Label
+    Friend WithEvents ParentAccountCheck As Ctl_ColorCheck
+    Friend WithEvents lblKaisyuTudo As Label
+    Friend WithEvents AllCollectorCodeBox As Ctl_GcCdBox
+    Friend WithEvents ProxyRemarkBox As Ctl_GcColorText
+    Friend WithEvents lblDaijinHjo As Label
+    Friend WithEvents txtItiranDaijinHjo As Ctl_GcColorText
+    Friend WithEvents txtAdr3 As Ctl_GcColorText
+    Friend WithEvents txtAdr4 As Ctl_GcColorText
+    Friend WithEvents ForeignPanel As Panel
+    Friend WithEvents ForeignNoRadio As Ctl_ColorRadio
+    Friend WithEvents radGaikoku_Yes As Ctl_ColorRadio
+    Friend WithEvents txtTukaCd As Ctl_GcCdBox
+    Friend WithEvents Label60 As Label
+    Friend WithEvents txtGotantou As Ctl_GcColorText
+    Friend WithEvents cboMitPrnFl As Ctl_GcColorCombo
+    Friend WithEvents Label61 As Label
+    Friend WithEvents txtTokskBnrCd5 As Ctl_GcCdBox
+    Friend WithEvents SpecialBannerNameLabel5 As Label
+    Friend WithEvents txtTokskBnrCd4 As Ctl_GcCdBox
+    Friend WithEvents SpecialBannerNameLabel4 As Label
+    Friend WithEvents txtTokskBnrCd3 As Ctl_GcCdBox
+    Friend WithEvents SpecialBannerNameLabel3 As Label
+    Friend WithEvents txtTokskBnrCd2 As Ctl_GcCdBox
+    Friend WithEvents SpecialBannerNameLabel2 As Label
+    Friend WithEvents Panel3 As Panel
+    Friend WithEvents pnlItiranJoken As Panel
+    Friend WithEvents btnJokenSyosai As Button
+    Friend WithEvents grpJokenSyosai As GroupBox
+    Friend WithEvents txtFindTokskBnrCd5 As Ctl_GcCdBox
+    Friend WithEvents txtFindTikuCd As Ctl_GcCdBox
+    Friend WithEvents txtFindTokskBnrCd4 As Ctl_GcCdBox
+    Friend WithEvents txtFindTokskBnrCd3 As Ctl_GcCdBox
+    Friend WithEvents txtFindTokskBnrCd2 As Ctl_GcCdBox
+    Friend WithEvents txtFindTokskBnrCd1 As Ctl_GcCdBox
+    Friend WithEvents lblItiranHinBnr5 As Label
+    Friend WithEvents Label63 As Label
+    Friend WithEvents lblItiranHinBnr4 As Label
+    Friend WithEvents lblItiranHinBnr3 As Label
+End Class

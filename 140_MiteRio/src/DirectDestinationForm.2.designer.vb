@@ -1,0 +1,49 @@
+Partial Class DirectDestinationForm
+    Inherits MiteRio.CommonBaseForm
+
+    Friend WithEvents pnlItiran As System.Windows.Forms.Panel
+    Friend WithEvents pnlKobetu As System.Windows.Forms.Panel
+    Friend WithEvents lblUnsouTitle As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblInpman As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtNm1 As Ctl_GcColorText
+    Friend WithEvents txtFaxno As Ctl_GcColorText
+    Friend WithEvents txtTelno As Ctl_GcColorText
+    Friend WithEvents txtAdr2 As Ctl_GcColorText
+    Friend WithEvents txtAdr1 As Ctl_GcColorText
+    Friend WithEvents txtPostNo As Ctl_GcColorText
+    Friend WithEvents txtKm As Ctl_GcColorText
+    Friend WithEvents txtRm As Ctl_GcColorText
+    Friend WithEvents txtNm2 As Ctl_GcColorText
+    Friend WithEvents lblSirskRm As System.Windows.Forms.Label
+    Friend WithEvents lblUnsouRm As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents txtUrl As Ctl_GcColorText
+    Friend WithEvents txtMail As Ctl_GcColorText
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents txtSirskCd As Ctl_GcCdBox
+    Friend WithEvents txtUnsouCd As Ctl_GcCdBox
+    Friend WithEvents lblMode As System.Windows.Forms.Label
+    Friend WithEvents txtKeisyoNm As Ctl_GcColorText
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents lblMntYmd As System.Windows.Forms.Label
+    Friend WithEvents ImeComp As GrapeCity.Win.Editors.GcIme
+    Friend WithEvents txtCd As Ctl_GcCdBox
+    Friend WithEvents pnlInputForm As System.Windows.Forms.Panel
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents txtItiranMstCd As Ctl_GcCdBox
+    Friend WithEvents spdMaster As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdMaster_Sheet1 As FarPoint.Win.Spread.SheetView
+End Class

@@ -1,0 +1,52 @@
+Partial Class ProductMasterForm
+    Inherits MiteRio.BaseEntryForm
+
+    Friend WithEvents txtHinKbn1 As MiteRio.Ctl_GcColorText
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents lblHinKbn5 As System.Windows.Forms.Label
+    Friend WithEvents lblHinKbn4 As System.Windows.Forms.Label
+    Friend WithEvents lblHinKbn3 As System.Windows.Forms.Label
+    Friend WithEvents lblHinKbn2 As System.Windows.Forms.Label
+    Friend WithEvents lblHinKbn1 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents lblKikakuTitle As System.Windows.Forms.Label
+    Friend WithEvents txtItiranNum As MiteRio.Ctl_GcColorNum
+    Friend WithEvents txtItiranDate As MiteRio.Ctl_GcColorDate
+    Friend WithEvents cboItiranCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents txtLeadTime As MiteRio.Ctl_GcColorNum
+    Friend WithEvents txtHiriSur As MiteRio.Ctl_GcColorNum
+    Friend WithEvents cboKazeiUricd As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboHinSyuCdJyu As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents cboHinSyuCdSir As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents cboHinSyuCdHtu As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboKazeiSircd As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents cboHinSyuCdUri As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents cboKngHsuFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboHinSyuCdNsk As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents cboKakerituYouhi As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents cboZaikoYouhi As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents cboTanaHou As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents cboTankaFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents lblTankaFl As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,56 @@
+Partial Class ProductMasterForm
+    Inherits MiteRio.BaseEntryForm
+
+    Friend WithEvents txtFindHinBnrCd1 As Ctl_GcCdBox
+    Friend WithEvents lblItiranHinBnr1 As System.Windows.Forms.Label
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents btnJokenSyosai As System.Windows.Forms.Button
+    Friend WithEvents pnlItiranJoken As System.Windows.Forms.Panel
+    Friend WithEvents grpJokenSyosai As System.Windows.Forms.GroupBox
+    Friend WithEvents txtFindHinBnrCd6 As Ctl_GcCdBox
+    Friend WithEvents txtFindHinBnrCd5 As Ctl_GcCdBox
+    Friend WithEvents txtFindHinBnrCd4 As Ctl_GcCdBox
+    Friend WithEvents txtFindHinBnrCd3 As Ctl_GcCdBox
+    Friend WithEvents txtFindHinBnrCd2 As Ctl_GcCdBox
+    Friend WithEvents lblItiranHinBnr6 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr5 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr4 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr3 As System.Windows.Forms.Label
+    Friend WithEvents lblItiranHinBnr2 As System.Windows.Forms.Label
+    Friend WithEvents txtFindSoukoCd As Ctl_GcCdBox
+    Friend WithEvents txtFindSirskCd As Ctl_GcCdBox
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindKoseiIppan As Ctl_ColorCheck
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindZaikoHi As Ctl_ColorCheck
+    Friend WithEvents chkFindZaikoYou As Ctl_ColorCheck
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents chkFindKoseiKansei As Ctl_ColorCheck
+    Friend WithEvents Panel6 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindSiyoOff As Ctl_ColorCheck
+    Friend WithEvents chkFindSiyoOn As Ctl_ColorCheck
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents txtFindTukaCd As Ctl_GcCdBox
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Panel7 As System.Windows.Forms.Panel
+    Friend WithEvents radLotFl_Normal As Ctl_ColorRadio
+    Friend WithEvents radLotFl_Lot As Ctl_ColorRadio
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents Panel9 As System.Windows.Forms.Panel
+    Friend WithEvents chkFindLotFl_Lot As Ctl_ColorCheck
+    Friend WithEvents chkFindLotFl_Normal As Ctl_ColorCheck
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents txtZaikoCaseTnkNuki As Ctl_GcColorNum
+    Friend WithEvents txtZaikoTnkNuki As Ctl_GcColorNum
+    Friend WithEvents cboCaseTaniNm As Ctl_GcColorCombo
+    Friend WithEvents Label58 As Label
+    Friend WithEvents txtJurUriTnk4_Komi As Ctl_GcColorNum
+    Friend WithEvents txtJurUriTnk3_Komi As Ctl_GcColorNum
+    Friend WithEvents txtJurUriTnk2_Komi As Ctl_GcColorNum
+    Friend WithEvents txtJurUriTnk1_Komi As Ctl_GcColorNum
+    Friend WithEvents txtJurUriTnk4_Nuki As Ctl_GcColorNum
+End Class
