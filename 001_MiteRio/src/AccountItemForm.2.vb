@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class AccountItemForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents accountGroup As System.Windows.Forms.GroupBox
     Friend WithEvents spreadContextMenu As System.Windows.Forms.ContextMenuStrip
@@ -83,7 +83,7 @@ Partial Public Class AccountItemForm
             End With
 
             'デバッグ
-            m_clsDaijin = New CLS_C84_Daijin(AppGlobals.gcnnMain)
+            m_clsDaijin = New CLS_C84_Daijin(FK01.gcnnMain)
 
         Catch ex As Exception
             ' Frame 0 of a fresh StackTrace is this method, so the message names the method that
@@ -110,7 +110,7 @@ Partial Public Class AccountItemForm
         Try
 
             'パブリックプロパティ（呼び出し元のフォームのウィンドウハンドル）をフォームのハンドルで更新
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrmsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrmsg) < 0 Then
                 Exit Sub
             End If
 
@@ -130,7 +130,7 @@ Partial Public Class AccountItemForm
             If SpdCopySheet(strErrmsg) <> RtnCode.Success Then Exit Sub
 
             'フォームの位置の復元
-            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", buf) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", buf) = 0 Then
                 If IsNumeric(buf) Then
                     ' Only a normal-state window gets its saved bounds back. Minimized is ignored
                     ' so the screen never opens minimized, and maximized sets only the state. A
@@ -141,22 +141,22 @@ Partial Public Class AccountItemForm
                         Case FormWindowState.Maximized
                             Me.WindowState = FormWindowState.Maximized
                         Case Else
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", buf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", buf) = 0 Then
                                 If IsNumeric(buf) Then
                                     Me.Left = CInt(buf)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", buf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", buf) = 0 Then
                                 If IsNumeric(buf) Then
                                     Me.Top = CInt(buf)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", buf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", buf) = 0 Then
                                 If IsNumeric(buf) Then
                                     Me.Width = CInt(buf)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", buf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", buf) = 0 Then
                                 If IsNumeric(buf) Then
                                     Me.Height = CInt(buf)
                                 End If
@@ -166,7 +166,7 @@ Partial Public Class AccountItemForm
             End If
 
             '会計の状態を表示する。
-            If AppGlobals.gunySIWAKE_BMN = AccountDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 Me.departmentUsageLabel.Text = "有り"
             Else
                 Me.departmentUsageLabel.Text = "無し"
@@ -245,7 +245,7 @@ Partial Public Class AccountItemForm
         End Select
 
         'オペレーションログ書込も兼ねる
-        Call AppGlobals.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         'フォームの位置の保存
         Try
@@ -253,16 +253,16 @@ Partial Public Class AccountItemForm
             ' WindowState is stored as its integer value, which the load code compares against
             ' FormWindowState. The bounds saved with it are read back only when the saved state is
             ' normal.
-            Call IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-            Call IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
-            Call IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-            Call IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-            Call IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
 
             ' Failures while saving the position or bringing the caller to the front are
             ' swallowed, so they never stop the form from closing.
             If m_Yobidasimoto_Handle <> 0 Then
-                Call AppGlobals.FK01_FncToTopGamenEx(m_Yobidasimoto_Handle, "")
+                Call FK01.FK01_FncToTopGamenEx(m_Yobidasimoto_Handle, "")
             End If
         Catch ex As Exception
 

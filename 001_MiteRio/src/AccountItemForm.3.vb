@@ -1,5 +1,5 @@
 Partial Public Class AccountItemForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "定数宣言"
@@ -192,7 +192,7 @@ Partial Public Class AccountItemForm
     Protected Overrides Sub SubF5Syori()
         ' The log entry is written before the mode check, so it is recorded even when the mode is
         ' not DataInp and nothing is saved.
-        AppGlobals.FK01_WriteOpeLog("更新", "転記種類: " & cboTenkiKbn.Text)
+        FK01.FK01_WriteOpeLog("更新", "転記種類: " & cboTenkiKbn.Text)
 
         ' Saving happens only in data-entry mode. In any other mode F5 does nothing beyond the log
         ' line.
@@ -514,9 +514,9 @@ Partial Public Class AccountItemForm
             ' shortcuts come from SetShortcuts_Combo.
             lc_CtlNmList.Add(Me.cboTenkiKbn.Name)
 
-            ControlDefinitions.SetShortcuts_Combo(Me.cboTenkiKbn, Me.GcShortcut1, Nothing, False)
+            CtlDef.SetShortcuts_Combo(Me.cboTenkiKbn, Me.GcShortcut1, Nothing, False)
 
-            ControlDefinitions.SetShortcuts(Me, Me.GcShortcut1, lc_CtlNmList.ToArray, True)
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, lc_CtlNmList.ToArray, True)
 
             SetShortcutsAll = 0
         Catch ex As Exception

@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class AccountItemForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''スプレッドがフォーカスGetした時のカレントセル
     ''  スプレッドにフォーカスがあって再表示(Show())した時に使用
@@ -439,7 +439,7 @@ Partial Public Class AccountItemForm
         wrkStr = ""
         Dim focusTarget As Control = Nothing
         Try
-            If gunySIWAKE_BMN = AccountDefinitions.genmSiwakeBmn.Ari Then
+            If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 lblBmnSiyo.Text = "有り"
             Else
                 lblBmnSiyo.Text = "無し"
@@ -485,7 +485,7 @@ Partial Public Class AccountItemForm
             ' The form is disabled while loading so no input arrives between clearing the sheets
             ' and refilling them. Finally enables it again, even after Exit Sub.
             Me.Enabled = False
-            AppGlobals.FK01_WriteOpeLog("表示", "転記種類: " & cboTenkiKbn.Text)
+            FK01.FK01_WriteOpeLog("表示", "転記種類: " & cboTenkiKbn.Text)
             ' 変数初期化
             Call HensuuClear_On_DataInput()
             ' データ取得

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class AccountItemForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '==========================================================================================
     '　機能：科目リスト取得
@@ -58,7 +58,7 @@ Partial Public Class AccountItemForm
                         'マスタ登録データ
                         If LD_DaijinKmk.ExistFlg = False Then
 
-                            LD_DaijinKmk.KAISYA_CD = AppGlobals.gstrKaiCd  '会社コード
+                            LD_DaijinKmk.KAISYA_CD = FK01.gstrKaiCd  '会社コード
                             LD_DaijinKmk.TENKI_KBN = g_nTenkiKbn  '転期区分
                             LD_DaijinKmk.DENKU_CD = LD_DaijinKmk.C06_DENKU_CD   '伝区コード
 
@@ -76,13 +76,13 @@ Partial Public Class AccountItemForm
                                              "380", "381", "383", "384"
                                             '2重払状態によって、入力位置を特定する
                                             Select Case LD_DaijinKmk.C06_UTIWAKE_FL
-                                                Case AccountDefinitions.genmUtiwakeFl.Kari '借方
+                                                Case FKDef.genmUtiwakeFl.Kari '借方
                                                     LD_DaijinKmk.KARI_HJO_FL = 1
                                                     LD_DaijinKmk.KASI_HJO_FL = 0
-                                                Case AccountDefinitions.genmUtiwakeFl.Kasi   '貸方
+                                                Case FKDef.genmUtiwakeFl.Kasi   '貸方
                                                     LD_DaijinKmk.KARI_HJO_FL = 0
                                                     LD_DaijinKmk.KASI_HJO_FL = 1
-                                                Case AccountDefinitions.genmUtiwakeFl.Both   '両方
+                                                Case FKDef.genmUtiwakeFl.Both   '両方
                                                     LD_DaijinKmk.KARI_HJO_FL = 1
                                                     LD_DaijinKmk.KASI_HJO_FL = 1
                                                 Case Else
@@ -97,13 +97,13 @@ Partial Public Class AccountItemForm
                                 Case Else   '一般
                                     '2重払状態によって、入力位置を特定する
                                     Select Case LD_DaijinKmk.C06_UTIWAKE_FL
-                                        Case AccountDefinitions.genmUtiwakeFl.Kari '借方
+                                        Case FKDef.genmUtiwakeFl.Kari '借方
                                             LD_DaijinKmk.KARI_HJO_FL = 1
                                             LD_DaijinKmk.KASI_HJO_FL = 0
-                                        Case AccountDefinitions.genmUtiwakeFl.Kasi   '貸方
+                                        Case FKDef.genmUtiwakeFl.Kasi   '貸方
                                             LD_DaijinKmk.KARI_HJO_FL = 0
                                             LD_DaijinKmk.KASI_HJO_FL = 1
-                                        Case AccountDefinitions.genmUtiwakeFl.Both   '両方
+                                        Case FKDef.genmUtiwakeFl.Both   '両方
                                             LD_DaijinKmk.KARI_HJO_FL = 1
                                             LD_DaijinKmk.KASI_HJO_FL = 1
                                         Case Else
@@ -179,11 +179,11 @@ Partial Public Class AccountItemForm
 
                     '現掛区分
                     Select Case VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).C06_GENKAKE_FL
-                        Case AccountDefinitions.genmGenKakeFl.Kake
+                        Case FKDef.genmGenKakeFl.Kake
                             LS_GenKake = "掛"
-                        Case AccountDefinitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             LS_GenKake = "現金"
-                        Case AccountDefinitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             ' Non-zero C06_MUKE_FUGO shows 前受 and zero shows 前払.
                             If VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).C06_MUKE_FUGO <> 0 Then
                                 LS_GenKake = "前受"

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports CMM = MiteRio.MDL_Main
 
 Partial Public Class AccountItemForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ' バックグラウンド処理用
 
@@ -112,7 +112,7 @@ Partial Public Class AccountItemForm
                     PI_Sheet.Cells( _
                             PI_FirstRow, .Fld(4).Retu + 1, _
                             PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1 _
-                        ).BackColor = ControlDefinitions.lockedBackColor
+                        ).BackColor = CtlDef.lockedBackColor
                 End If
             End With
 
@@ -389,7 +389,7 @@ Partial Public Class AccountItemForm
 
                 .TaskType = bgKousinType.DataUpdate
                 ' The maintenance date comes from the server clock, not the local one.
-                .MaintenanceDate = AppGlobals.gcnnMain.GetSvrTime(False)
+                .MaintenanceDate = FK01.gcnnMain.GetSvrTime(False)
             End With
 
             'バックグラウンドワーカー・キックパラメータリセット
@@ -631,7 +631,7 @@ Partial Public Class AccountItemForm
             ' failure to bring the window forward, or Cancel returns -255. Result 15 brings the
             ' running screen to the front and asks the user. OK checks again.
             Do
-                Select Case AppGlobals.FK01_FncCheckHyojiPG(PI_TargetPgId, hHandle, PO_ErrMsg)
+                Select Case FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, hHandle, PO_ErrMsg)
                     Case 0
                         Exit Do
 
@@ -641,7 +641,7 @@ Partial Public Class AccountItemForm
                         Exit Function
                 End Select
 
-                If AppGlobals.FK01_FncToTopGamen(hHandle, PO_ErrMsg) < 0 Then
+                If FK01.FK01_FncToTopGamen(hHandle, PO_ErrMsg) < 0 Then
                     Exit Function
                 End If
 
@@ -759,7 +759,7 @@ Partial Public Class AccountItemForm
                 m_BgKick.IsEntryOk = False      'CLEAR_PGID時にTagetに登録され
                 'ているPGIDは無条件消去するのでここでのクリアは可否は問わない
 
-                AppGlobals.FK01_FncClear_PGID(m_BgKick.TagerPdId, wErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, wErrMsg)
                 If wErrMsg <> "" Then
                     If m_BgKick.ErrMsg <> "" Then
                         m_BgKick.ErrMsg &= vbCrLf & vbCrLf
@@ -827,7 +827,7 @@ Partial Public Class AccountItemForm
             ' The form is brought to the front, shown and re-enabled before the focus is set. A
             ' control on a disabled form cannot take the focus.
             Dim wHndl As System.IntPtr = Me.Handle
-            AppGlobals.FK01_FncToTopGamenEx(wHndl, "")
+            FK01.FK01_FncToTopGamenEx(wHndl, "")
 
             Call MyBase.Show()      ' 画面の前面へ出す
             Me.Enabled = True

@@ -6,7 +6,7 @@ Imports GrapeCity.Spreadsheet
 Imports GrapeCity.Win.Spread
 
 Partial Public Class AccountItemForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Public Delegate Sub AfterBgwKickEventHandler(ByRef sender As Object)
     Public Delegate Sub AfterBgwKousinEventHandler(ByRef sender As Object)

@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class AccountItemForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "定数定義"

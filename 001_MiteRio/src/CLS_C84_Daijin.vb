@@ -66,12 +66,12 @@ Public Class CLS_C84_Daijin
         'ｄｅｎｋｕｎ2を結合して取得
         Public C06_DENKU_CD As String           ' DENKU_CD As String               'varchar(15)       8.伝区コード（伝票区分コード）</T>
         Public C06_DENKU_RM As String           ' DENKU_RM As String               'varchar(30)       9.伝票区分名</T>
-        Public C06_GENKAKE_FL As AccountDefinitions.genmGenKakeFl    ' GENKAKE_FL As Integer            'tinyint           10.減価償却入力フラグギュメンカキゲンカキャクキフラグ</T>
+        Public C06_GENKAKE_FL As FKDef.genmGenKakeFl    ' GENKAKE_FL As Integer            'tinyint           10.減価償却入力フラグギュメンカキゲンカキャクキフラグ</T>
         Public C06_URIK_FUGO As Integer         ' URIK_FUGO As Integer             'tinyint           14.売掛システム更新符号(0:更新しない, 1:増加, 2:減少)</T>
         Public C06_KAIK_FUGO As Integer         ' KAIK_FUGO As Integer             'tinyint           15.買掛システム更新符号(0:更新しない, 1:増加, 2:減少)</T>
         Public C06_MUKE_FUGO As Integer         ' MUKE_FUGO As Integer             'tinyint           16.支払手形システム更新符号(0:更新しない, 1:増加, 2:減少)</T>
         Public C06_MHAR_FUGO As Integer         ' MHAR_FUGO As Integer             'tinyint           17.受取手形システム更新符号(1:更新しない, 1:増加, 2:減少)</T>
-        Public C06_UTIWAKE_FL As AccountDefinitions.genmUtiwakeFl    'UTIWAKE_FL As Integer             'tinyint           18.内訳入力対象コード(0:なし, 1:買掛内訳, 2:減価償却内訳)</T>
+        Public C06_UTIWAKE_FL As FKDef.genmUtiwakeFl    'UTIWAKE_FL As Integer             'tinyint           18.内訳入力対象コード(0:なし, 1:買掛内訳, 2:減価償却内訳)</T>
 
 
         Public Sub Initialize()
@@ -112,12 +112,12 @@ Public Class CLS_C84_Daijin
 
             C06_DENKU_CD = ""             ' DENKU_CD As String               'varchar(15)       8.伝区コード（伝票区分コード）</T>
             C06_DENKU_RM = ""             ' DENKU_RM As String               'varchar(30)       9.伝票区分名</T>
-            C06_GENKAKE_FL = AccountDefinitions.genmGenKakeFl.None    ' GENKAKE_FL As Integer            'tinyint           10.減価償却入力フラグギュメンカキゲンカキャクキフラグ</T>
+            C06_GENKAKE_FL = FKDef.genmGenKakeFl.None    ' GENKAKE_FL As Integer            'tinyint           10.減価償却入力フラグギュメンカキゲンカキャクキフラグ</T>
             C06_URIK_FUGO = 0             ' URIK_FUGO As Integer             'tinyint           14.売掛システム更新符号(0:更新しない, 1:増加, 2:減少)</T>
             C06_KAIK_FUGO = 0             ' KAIK_FUGO As Integer             'tinyint           15.買掛システム更新符号(0:更新しない, 1:増加, 2:減少)</T>
             C06_MUKE_FUGO = 0             ' MUKE_FUGO As Integer             'tinyint           16.支払手形システム更新符号(0:更新しない, 1:増加, 2:減少)</T>
             C06_MHAR_FUGO = 0             ' MHAR_FUGO As Integer             'tinyint           17.受取手形システム更新符号(1:更新しない, 1:増加, 2:減少)</T>
-            C06_UTIWAKE_FL = AccountDefinitions.genmUtiwakeFl.Nasi    'UTIWAKE_FL As Integer             'tinyint           18.内訳入力対象コード(0:なし, 1:買掛内訳, 2:減価償却内訳)</T>
+            C06_UTIWAKE_FL = FKDef.genmUtiwakeFl.Nasi    'UTIWAKE_FL As Integer             'tinyint           18.内訳入力対象コード(0:なし, 1:買掛内訳, 2:減価償却内訳)</T>
 
         End Sub
     End Structure
@@ -261,7 +261,7 @@ Public Class CLS_C84_Daijin
         End If
         ' The company comes from AppGlobals.gstrKaiCd, not from a parameter, so the list
         ' always belongs to the currently selected company.
-        wSb.AppendLine(" C06.KAISYA_CD = '" & SqlText(AppGlobals.gstrKaiCd) & "' ")
+        wSb.AppendLine(" C06.KAISYA_CD = '" & SqlText(FK01.gstrKaiCd) & "' ")
         wSb.AppendLine("ORDER BY ")
         ' Ordering by category code keeps the list in the same order on every read.
         wSb.AppendLine(" C06.DENKU_CD ")
@@ -340,12 +340,12 @@ Public Class CLS_C84_Daijin
         ' always carries its category code, name and flags.
         PO_Struct.C06_DENKU_CD = CType(PI_dr("C06_DENKU_CD"), String).Trim
         PO_Struct.C06_DENKU_RM = CType(PI_dr("C06_DENKU_RM"), String).Trim
-        PO_Struct.C06_GENKAKE_FL = CType(PI_dr("C06_GENKAKE_FL"), AccountDefinitions.genmGenKakeFl)
+        PO_Struct.C06_GENKAKE_FL = CType(PI_dr("C06_GENKAKE_FL"), FKDef.genmGenKakeFl)
         PO_Struct.C06_URIK_FUGO = CType(PI_dr("C06_URIK_FUGO"), Integer)
         PO_Struct.C06_KAIK_FUGO = CType(PI_dr("C06_KAIK_FUGO"), Integer)
         PO_Struct.C06_MUKE_FUGO = CType(PI_dr("C06_MUKE_FUGO"), Integer)
         PO_Struct.C06_MHAR_FUGO = CType(PI_dr("C06_MHAR_FUGO"), Integer)
-        PO_Struct.C06_UTIWAKE_FL = CType(PI_dr("C06_UTIWAKE_FL"), AccountDefinitions.genmUtiwakeFl)
+        PO_Struct.C06_UTIWAKE_FL = CType(PI_dr("C06_UTIWAKE_FL"), FKDef.genmUtiwakeFl)
 
     End Sub
 

@@ -61,7 +61,7 @@ Partial Public Class JournalEntryForm
 
             '■画面への表示(１つ１つ直してゆく)
             '部門使用の有無
-            If AppGlobals.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                 Me.lblBmnSiyo.Text = "有り"
             Else
                 Me.lblBmnSiyo.Text = "無し"
@@ -187,7 +187,7 @@ Partial Public Class JournalEntryForm
 
 
             '部門使わないのなら、非表示にする
-            If AppGlobals.gunySIWAKE_BMN <> genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN <> genmSiwakeBmn.Ari Then
 
                 'まとめて表示不可
                 With Me.chkKariBmnFl
@@ -339,7 +339,7 @@ Partial Public Class JournalEntryForm
         Dim strTemp As String = ""
         Try
             'ウィンドウサイズや位置
-            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strTemp) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strTemp) = 0 Then
                 If IsNumeric(strTemp) = True Then
                     Dim iniWindowState As Integer = CInt(strTemp)
                     Select Case iniWindowState
@@ -350,22 +350,22 @@ Partial Public Class JournalEntryForm
                             Me.WindowState = FormWindowState.Maximized
 
                         Case Else
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTemp) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTemp) = 0 Then
                                 If IsNumeric(strTemp) = True Then
                                     Me.Left = CInt(strTemp)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTemp) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTemp) = 0 Then
                                 If IsNumeric(strTemp) = True Then
                                     Me.Top = CInt(strTemp)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTemp) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTemp) = 0 Then
                                 If IsNumeric(strTemp) = True Then
                                     Me.Width = CInt(strTemp)
                                 End If
                             End If
-                            If IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTemp) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTemp) = 0 Then
                                 If IsNumeric(strTemp) = True Then
                                     Me.Height = CInt(strTemp)
                                 End If
@@ -436,11 +436,11 @@ Partial Public Class JournalEntryForm
     Private Sub FRM_C84_002_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             'ウィンドウサイズや位置の保存
-            IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-            IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
         Catch ex As Exception
         End Try
     End Sub

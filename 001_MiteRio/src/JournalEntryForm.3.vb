@@ -192,7 +192,7 @@ Partial Public Class JournalEntryForm
 
         ' While the list is dropped down, keys are left to the list itself and are not treated as
         ' a reset.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
             Return
         End If
 
@@ -691,7 +691,7 @@ Partial Public Class JournalEntryForm
 
             ' An empty name list is passed, together with True, to the shared shortcut setup for
             ' this form.
-            Call ControlDefinitions.SetShortcuts(Me, GcShortcut1, al.ToArray, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, al.ToArray, True)
 
             SetShortcutsAll = 0
 

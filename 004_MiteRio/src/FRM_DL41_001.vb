@@ -129,7 +129,7 @@ Public Class FRM_DL41_001
             End If
 
             'アクティブフォーム毎専用定義(エクセルテンプレート)
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             '出力条件のレジストリ情報取得
             m_Joken.Initialize()

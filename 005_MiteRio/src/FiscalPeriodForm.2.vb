@@ -1,5 +1,5 @@
 Partial Public Class FiscalPeriodForm
-    Inherits PeriodFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region

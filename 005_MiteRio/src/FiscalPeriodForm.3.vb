@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class FiscalPeriodForm
-    Inherits PeriodFormBase
+    Inherits FRM_COM01_001
 
     '************************************************************************************************
     '* メソッド名     SetNengetu
@@ -18,15 +18,15 @@ Partial Public Class FiscalPeriodForm
             PO_ErrMsg = ""
 
             'FK01_CalcKessanYmd関数にフォーカスの入っている月を渡して、その月の決算年月日を求める
-            If AppGlobals.FK01_CalcKessanYmd(Me.txtKikan.Text, AppGlobals.gstrSetlYmd) <> 0 Then
+            If FK01.FK01_CalcKessanYmd(Me.txtKikan.Text, FK01.gstrSetlYmd) <> 0 Then
                 ' Any nonzero return from FK01_CalcKessanYmd is reported with this one message.
                 PO_ErrMsg = "基準日は最古の決算年月日以後を指定してください。"
                 Exit Function
             End If
 
-            strToYmd = DateUtility.Com06_99toDD(AppGlobals.gstrSetlYmd)
+            strToYmd = Com06.Com06_99toDD(FK01.gstrSetlYmd)
             ' Wfd starts at the fiscal year-end date just worked out into gstrSetlYmd.
-            Dim Wfd As Date = DateUtility.Com06_ToDate(DateUtility.Com06_99toDD(AppGlobals.gstrSetlYmd), DateUtility.DATESTR_TYPE.YMD)
+            Dim Wfd As Date = Com06.Com06_ToDate(Com06.Com06_99toDD(FK01.gstrSetlYmd), Com06.DATESTR_TYPE.YMD)
             ' Going back a year and forward a day turns the year-end date into the year-start
             ' date, e.g. 20240331 to 20230331 to 20230401.
             Wfd = DateAdd(DateInterval.Year, -1, Wfd) ' 一年減らすことで年度開始年月日を取得
@@ -39,25 +39,25 @@ Partial Public Class FiscalPeriodForm
             strGessyo = Me.txtKikan.Text.Substring(0, 6) & "01"
             ' txtKikan.Text needs at least six characters. A shorter value throws in Substring and
             ' ends in the Catch block.
-            strGetumatu = DateUtility.Com06_99toDD(strGessyo.Substring(0, 6) & "99")
+            strGetumatu = Com06.Com06_99toDD(strGessyo.Substring(0, 6) & "99")
 
             ' strGessyo is always day 01, so going back a month never has to shorten the day.
             ' January goes to December of the year before, e.g. 20240101 to 20231201.
-            strZengetuGessyo = DateAdd(DateInterval.Month, -1, CDate(DateUtility.Com06_DayFmt(strGessyo))).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            strZengetuGessyo = DateAdd(DateInterval.Month, -1, CDate(Com06.Com06_DayFmt(strGessyo))).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             ' The month-end is built from the yyyyMM of the month just worked out, not from the
             ' selected month.
-            strZengetuGetumatu = DateUtility.Com06_99toDD(strZengetuGessyo.Substring(0, 6) & "99")
+            strZengetuGetumatu = Com06.Com06_99toDD(strZengetuGessyo.Substring(0, 6) & "99")
 
             'フォーカスの入っている月の1年前の月を設定
-            strZenGessyo = DateAdd(DateInterval.Year, -1, CDate(DateUtility.Com06_DayFmt(strGessyo))).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            strZenGessyo = DateAdd(DateInterval.Year, -1, CDate(Com06.Com06_DayFmt(strGessyo))).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             ' strZenGessyo is also day 01, so this is the same calendar month one year earlier.
-            strZenGetumatu = DateUtility.Com06_99toDD(strZenGessyo.Substring(0, 6) & "99")
+            strZenGetumatu = Com06.Com06_99toDD(strZenGessyo.Substring(0, 6) & "99")
 
             'フォーカスの入っている月の1年前の月を設定
-            strZenYmd = DateAdd(DateInterval.Year, -1, CDate(DateUtility.Com06_DayFmt(txtKikan.Text))).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            strZenYmd = DateAdd(DateInterval.Year, -1, CDate(Com06.Com06_DayFmt(txtKikan.Text))).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
             ' 該当の年度の月次予算データを各項目1か月単位で全月分（12か月）を取得する。
-            If BudgetQueries.GenHANB_NDO(AppGlobals.gstrSetlYmd, strGetumatu, MonthTuki, PO_ErrMsg) <> 0 Then
+            If BudgetQueries.GenHANB_NDO(FK01.gstrSetlYmd, strGetumatu, MonthTuki, PO_ErrMsg) <> 0 Then
                 ' This fixed message replaces whatever GenHANB_NDO put in PO_ErrMsg.
                 PO_ErrMsg = "月次予算ﾃﾞｰﾀに取得に失敗しました"
                 Exit Function

@@ -6,7 +6,7 @@ Imports MiteRio.MDL_LU61_Main
 
 Partial Public Class FiscalPeriodForm
 
-    Inherits PeriodFormBase
+    Inherits FRM_COM01_001
 
     '# モード
     Private Enum MyMode
@@ -17,7 +17,7 @@ Partial Public Class FiscalPeriodForm
 
     Private Sub XlsxReport1_Error(ByVal sender As Object, ByVal e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
         ' Report-engine errors go to the shared handler instead of this form.
-        ReportErrorJudge.Com02_JudgeVBReportError(XlsxReport1, e)
+        Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
     ''' <summary>
@@ -40,7 +40,7 @@ Partial Public Class FiscalPeriodForm
         Try
 
             '得意先事業所CD
-            If (IniFileAccess.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "TokJigyouCd", strIniVal) = 0) Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "TokJigyouCd", strIniVal) = 0) Then
                 ' Only a zero result from the read replaces the condition, so a missing key or
                 ' failed read keeps the branch code m_Joken already holds.
                 m_Joken.TokJigyouCd = strIniVal
@@ -86,7 +86,7 @@ Partial Public Class FiscalPeriodForm
         Try
 
             '得意先事業所CD
-            IniFileAccess.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "TokJigyouCd", m_Joken.TokJigyouCd)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "TokJigyouCd", m_Joken.TokJigyouCd)
 
             lngFncRtn = 0
 

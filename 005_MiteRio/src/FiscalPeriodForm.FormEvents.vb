@@ -2,7 +2,7 @@ Imports System.Globalization
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class FiscalPeriodForm
-    Inherits PeriodFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Builds the budget-versus-actual workbook in XlsxReport1 on the UI thread. All summary
@@ -767,7 +767,7 @@ Partial Public Class FiscalPeriodForm
                 ' yyyyMM part of first plus the "99" day form handled by Com06_99toDD, so each
                 ' call covers one month.
                 first = strFromYmd
-                dFirst1 = Com06_ToDate(strFromYmd, DateUtility.DATESTR_TYPE.YMD)
+                dFirst1 = Com06_ToDate(strFromYmd, Com06.DATESTR_TYPE.YMD)
                 ' first.Substring(0, 6) requires first to be at least six characters. A shorter
                 ' strFromYmd makes Substring throw, and the Catch reports it.
                 last = Com06_99toDD(first.Substring(0, 6) & "99")
@@ -932,7 +932,7 @@ Partial Public Class FiscalPeriodForm
                 first = strFromYmd
                 ' dFirst1 is parsed again from strFromYmd, so the clamped day from the sales loop
                 ' does not carry over into this loop.
-                dFirst1 = Com06_ToDate(strFromYmd, DateUtility.DATESTR_TYPE.YMD)
+                dFirst1 = Com06_ToDate(strFromYmd, Com06.DATESTR_TYPE.YMD)
                 last = Com06_99toDD(first.Substring(0, 6) & "99")
                 ' Same month stepping as the actual-sales loop. Month i of purchases lines up with
                 ' month i of sales.
@@ -1063,7 +1063,7 @@ Partial Public Class FiscalPeriodForm
                 ' year. It is then converted with Com06_DDto99, and the result replaces
                 ' gstrSetlYmd in the prior-year target queries. AddYears on a leap day yields the
                 ' 28th of the same month a year earlier.
-                Dim Date1 As Date = Com06_ToDate(Com06_99toDD(gstrSetlYmd), DateUtility.DATESTR_TYPE.YMD)
+                Dim Date1 As Date = Com06_ToDate(Com06_99toDD(gstrSetlYmd), Com06.DATESTR_TYPE.YMD)
                 Date1 = Date1.AddYears(-1)
                 Zen_strFromYmd = Com06_DDto99(Date1.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo))
 
@@ -1300,7 +1300,7 @@ Partial Public Class FiscalPeriodForm
                 ' first is immediately replaced below. Only the prior-year start derived from
                 ' strFromYmd is used as the first range.
                 first = strFromYmd
-                Date1 = Com06_ToDate(strFromYmd, DateUtility.DATESTR_TYPE.YMD)
+                Date1 = Com06_ToDate(strFromYmd, Com06.DATESTR_TYPE.YMD)
                 ' Prior-year actuals start exactly one year before strFromYmd and then step month
                 ' by month like the current-year loop. Month i of both years lines up for the
                 ' monthly year-on-year ratios.
@@ -1460,7 +1460,7 @@ Partial Public Class FiscalPeriodForm
                 ' first, last and dFirst1 are reset again because the prior-year sales loop left
                 ' them twelve months ahead.
                 first = strFromYmd
-                Date1 = Com06_ToDate(strFromYmd, DateUtility.DATESTR_TYPE.YMD)
+                Date1 = Com06_ToDate(strFromYmd, Com06.DATESTR_TYPE.YMD)
                 ' One year before the fiscal start, so prior-year purchase month i matches
                 ' current-year purchase month i.
                 dFirst1 = Date1.AddYears(-1)

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.Model
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class FiscalPeriodForm
-    Inherits PeriodFormBase
+    Inherits FRM_COM01_001
 
     'Form はコンポーネント一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -446,7 +446,7 @@ Partial Public Class FiscalPeriodForm
             '　EXCEL テンプレート関係
             '-------------------------------------
             ''テンプレートファイル名設定
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             '-------------------
             'プリンターをセット

@@ -60,11 +60,11 @@ Module MDL_LU61_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppGlobals.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             ' Returning here still runs Finally, so pstrErrMsg is shown and the mutex released,
             ' but FK01_Finalize is skipped.
-            If AppGlobals.FK01_Initialize(True, pstrErrMsg) Then
+            If FK01.FK01_Initialize(True, pstrErrMsg) Then
                 Return
             End If
 
@@ -74,7 +74,7 @@ Module MDL_LU61_Main
                     Application.Run(frmMain)
                 End If
             End Using
-            AppGlobals.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             '予想外のエラー処理

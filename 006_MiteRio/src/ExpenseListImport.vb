@@ -35,8 +35,8 @@ Module ExpenseListImport
             chkHaifu_Mi = True
             ' The office filter starts at the login office only when the system setting asks for
             ' it; otherwise every office is included.
-            If AppContext.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
-                JigyouCd = AppContext.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                JigyouCd = FK01.gstrInpJigyou
             Else
                 JigyouCd = ""
             End If
@@ -75,7 +75,7 @@ Module ExpenseListImport
             c_strSQL.Append(SubMakeSql(PO_ErrMsg))
             If PO_ErrMsg <> "" Then Exit Try
             'データ取出
-            If AppContext.gcnnMain.ExecuteAdapter(c_strSQL.ToString, PO_ds, "輸入経費リスト") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(c_strSQL.ToString, PO_ds, "輸入経費リスト") < 0 Then
                 PO_ErrMsg = "輸入経費リストの読み込みに失敗しました"
                 Exit Try
             End If
@@ -104,7 +104,7 @@ Module ExpenseListImport
                 ' Detail rows come back with GOKEI_ROW = 0, so 1 marks this row as the company
                 ' total.
                 .Item("GOKEI_ROW") = 1
-                .Item("HIN_NM1") = "＊ " & AppContext.gstrKaiRyk & " 計 ＊"
+                .Item("HIN_NM1") = "＊ " & FK01.gstrKaiRyk & " 計 ＊"
                 .Item("ZEIOFF") = decWkSUM_ZEIOFF
                 .Item("KANZEI") = decWkSUM_KANZEI
                 .Item("SYOKEIHI") = decWkSUM_SYOKEIHI
@@ -161,14 +161,14 @@ Module ExpenseListImport
         strSQL.AppendLine(" D31_SIR_HD AS H ")
 
         strSQL.AppendLine(" LEFT JOIN D32_SIR_BD AS B ON ")
-        strSQL.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "'")
+        strSQL.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "'")
 
         ' Inner join: slips whose supplier is not in this company's supplier master are left out.
         strSQL.AppendLine(" INNER JOIN M42_SIRSK AS SK ON ")
-        strSQL.AppendLine(" SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "'")
+        strSQL.AppendLine(" SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "'")
 
         strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS SO ON ")
-        strSQL.AppendLine(" SO.SOUKO_CD = B.SOUKO_CD AND SO.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "'")
+        strSQL.AppendLine(" SO.SOUKO_CD = B.SOUKO_CD AND SO.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "'")
 
         strSQL.AppendLine(" LEFT JOIN ")
         ' Each subquery is already grouped by DATA_NO and MEI_SEQ, so a body line matches at most
@@ -194,7 +194,7 @@ Module ExpenseListImport
         strSQL.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
         strSQL.AppendLine(" H.SIR_DEN_TYPE_FL = " & 0 & " AND ")
         ' This condition on B drops headers that have no body row, even though B is left-joined.
-        strSQL.AppendLine(" B.LINE_NO < " & AppContext.gunyTAX_LAST_LINE_NO & " AND ")
+        strSQL.AppendLine(" B.LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")
 
         ' Every optional clause ends in "AND ", because the company condition below always closes
         ' the WHERE.
@@ -215,7 +215,7 @@ Module ExpenseListImport
         End If
         If m_Joken.JigyouCd <> "" Then strSQL.AppendLine(" H.JIGYOU_CD = '" & EscapeSql(m_Joken.JigyouCd.Trim) & "' AND ")
         ' Closing condition with no trailing AND; it must stay last.
-        strSQL.AppendLine(" H.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+        strSQL.AppendLine(" H.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
         strSQL.AppendLine("ORDER BY ")
         ' DenNo has no case here, so it sorts only by slip number, data number and line.
@@ -246,7 +246,7 @@ Module ExpenseListImport
         strSql.AppendLine(" WHERE ")
         strSql.AppendLine("  DEN_BNR_CD = '1' AND ")
         strSql.AppendLine("  TRADE_COST_FL = " & PI_TradeCostFl & " AND ")
-        strSql.AppendLine("  KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+        strSql.AppendLine("  KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
         strSql.AppendLine(" GROUP BY DATA_NO, MEI_SEQ ")
         Return strSql.ToString
     End Function

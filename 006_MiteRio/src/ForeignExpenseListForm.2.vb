@@ -4,7 +4,7 @@ Imports System.Text
 Imports FarPoint.Win.Spread
 
 Partial Public Class ForeignExpenseListForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '-----------------------------------------------------------------------------------------------
     ' *** マクロの定義 ***
@@ -47,22 +47,22 @@ Partial Public Class ForeignExpenseListForm
             pnl1.Dock = DockStyle.Fill
 
             'ウィンドウ状態を復元
-            If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
                 If strValue = CStr(FormWindowState.Maximized) Then
                     WindowState = FormWindowState.Maximized
                 ElseIf strValue <> CStr(FormWindowState.Minimized) Then
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
                         ' CInt throws on non-numeric ini text, which lands in the Catch below,
                         ' shows the message and sets Abort.
                         Me.Width = CInt(strValue)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
                         Me.Height = CInt(strValue)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
                         Me.Top = CInt(strValue)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
                         Me.Left = CInt(strValue)
                     End If
                 End If
@@ -72,14 +72,14 @@ Partial Public Class ForeignExpenseListForm
             chkPreview.Checked = True
             ' Only an exact "0" turns preview off; a missing key or any other text leaves the
             ' default checked state.
-            IniFileHelper.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", strValue)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strValue)
             If strValue = "0" Then
                 chkPreview.Checked = False
             End If
 
             ' Template name comes from the program ID and name, e.g. ID "LS44" and name "List"
-            ' give "SeldaFen_ListFmtLS44_List.xlsx".
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & AppContext.gstrPgID & "_" & AppContext.gstrPgNm & ".xlsx"
+            ' give "FkHb_ListFmtLS44_List.xlsx".
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             MDL_LS44_Main.m_Joken.Initialize()
             ReadIni()
@@ -96,8 +96,8 @@ Partial Public Class ForeignExpenseListForm
             If SetSpdDefine() <> 0 Then Exit Try
 
             '仕入伝票入力の権限取得
-            If AppContext.FK01_GetKengen(C_SIRINP_PGID, AppContext.gstrInpMan, _entryPermissionClass, strErrMsg) <> 0 Then Exit Try
-            IniFileHelper.Com05_PathBuild(AppContext.gstrExeDirNm, C_SIRINP_EXENAME, m_exePath_SirInp)
+            If FK01.FK01_GetKengen(C_SIRINP_PGID, FK01.gstrInpMan, _entryPermissionClass, strErrMsg) <> 0 Then Exit Try
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_SIRINP_EXENAME, m_exePath_SirInp)
 
             '帳票
             ReportTypeCombo.Items.Clear()
@@ -108,7 +108,7 @@ Partial Public Class ForeignExpenseListForm
 
             '期間
             txtKikanFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-            txtKikanTo.Text = DateHelper.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtKikanTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
             ' Both distribution states are checked so the first search shows distributed and
             ' undistributed slips alike.
@@ -125,8 +125,8 @@ Partial Public Class ForeignExpenseListForm
             txtHinCdFr.CdCheck()
 
             '事業
-            ComboHelper.FK04_SetCombo_Jigyou(True, strErrMsg, BusinessCombo)
-            ComboHelper.FK04_GetComboSelectIndex(CObj(BusinessCombo), MDL_LS44_Main.m_Joken.JigyouCd, True, 0, 0)
+            FK04.FK04_SetCombo_Jigyou(True, strErrMsg, BusinessCombo)
+            FK04.FK04_GetComboSelectIndex(CObj(BusinessCombo), MDL_LS44_Main.m_Joken.JigyouCd, True, 0, 0)
 
         Catch ex As Exception
             ' Frame 0 is the method that built the StackTrace, so the message names this class and
@@ -158,9 +158,9 @@ Partial Public Class ForeignExpenseListForm
             'クラス内変数の初期化
             '自身をDesktopに登録
             '一覧系画面表示時に呼び出し
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, errMsg) < 0 Then Exit Try       '自PG起動情報更新
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, errMsg) < 0 Then Exit Try       '自PG起動情報更新
 
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)		'※追記
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)		'※追記
 
             '画面初期化
             SubChangeMode(MyMode.Init)
@@ -184,22 +184,22 @@ Partial Public Class ForeignExpenseListForm
 
     Private Sub FRM_LS44_001_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         '終了ログ出力
-        Call AppContext.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         '画面終了に伴う処理をここから記述
         '自分の画面の状態をINIファイルに書く
         'ウィンドウ状態を記録
-        Call IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
-        Call IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         ' Saved as "1" or "0" to match the constructor, which treats only "0" as off.
         If chkPreview.Checked = True Then
-            Call IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call IniFileHelper.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         '変更があれば書き込む
@@ -210,7 +210,7 @@ Partial Public Class ForeignExpenseListForm
 
         ' F1 is ignored while a dropdown is open or the form is disabled, so it does not start a
         ' search mid-selection.
-        If Not ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             If Me.Enabled Then
                 Select Case e.KeyCode
                     Case Keys.F1
@@ -266,11 +266,11 @@ Partial Public Class ForeignExpenseListForm
             '数値
             If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_CURRENCY, 0, -99999999999999.0, 99999999999999.0, True, strErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
             '数量
-            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_SUR, AppContext.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, strErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, strErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
             '重量
-            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_JUR, AppContext.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, strErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, strErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
             '単価
-            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_TANKA, AppContext.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, strErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(ResultSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, strErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) <> 0 Then Exit Try
 
             ' Reached only after all seven styles registered; any failure above exits with -255.
             nRet = 0

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class ForeignExpenseListForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub btnSyosai_Click(sender As Object, e As EventArgs) Handles btnSyosai.Click
         Dim strMsg As String

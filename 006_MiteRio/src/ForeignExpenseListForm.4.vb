@@ -9,7 +9,7 @@ Imports AdvanceSoftware.VBReport
 Imports System.Text
 
 Partial Public Class ForeignExpenseListForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     ''' <summary>

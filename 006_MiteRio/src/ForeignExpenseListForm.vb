@@ -4,7 +4,7 @@ Imports AdvanceSoftware.VBReport
 Imports System.Text
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ForeignExpenseListForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
@@ -59,7 +59,7 @@ Partial Public Class ForeignExpenseListForm
     ''' <summary>
     ''' Together with C_SIRINP_PGID, this names the purchase entry program that the screen links to.
     ''' </summary>
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe" ' 仕入入力　(実行ファイル名)
+    Private Const C_SIRINP_EXENAME As String = "FkHb_D31.exe" ' 仕入入力　(実行ファイル名)
 
     ''' <summary>
     ''' The last two sheet names match the report sort orders, by supplier and by slip number.
@@ -81,7 +81,7 @@ Partial Public Class ForeignExpenseListForm
     Private Const C_DSN_MEI_CNT As Integer = 23   '明細表示行数
 
     'Excel連携マクロ定数(Excel→VBReport)
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"
     ''' <summary>
     ''' The file name constant above starts with a backslash so it can be added straight onto a
     ''' folder path.

@@ -43,11 +43,11 @@ Module MDL_LS44_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
             'プログラムIDをセット
-            AppContext.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
             '初期処理
-            If AppContext.FK01_Initialize(True, strErrMsg) <> 0 Then Exit Try
+            If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then Exit Try
             '起動ログ書込み
-            AppContext.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
             'メニュー画面
             Using frm_Menu As New ForeignExpenseListForm
                 ' Abort set while the form was being built cancels startup without running it.
@@ -56,7 +56,7 @@ Module MDL_LS44_Main
                 End If
             End Using
             '終了処理
-            AppContext.FK01_Finalize()
+            FK01.FK01_Finalize()
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)

@@ -10,7 +10,7 @@ Module MDL_F52_Main
     Private m_mutex As Threading.Mutex
 
     Public m_Joken As TransferRequestData.Joken
-    Public m_frmSyori As ProgressForm       '処理中フォーム
+    Public m_frmSyori As FRM_COM09_001       '処理中フォーム
 
     '----------------------------------------------------------------------------------------------
     '　機能：メインメソッド

@@ -183,7 +183,7 @@ Module TransferRequestData
     '----------------------------------------------------------------------------------------------
     Public Function Read_M24_KOZA(ByRef PO_ErrMsg As String) As Integer
         Dim SQL As New StringBuilder
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim RetValue As Integer = -255
         Dim ds As DataSet = Nothing
 
@@ -204,7 +204,7 @@ Module TransferRequestData
                 PO_ErrMsg = "口座マスタの読み込みに失敗しました"
                 Exit Try
 
-            ElseIf ret = CommonDefinitions.Com01Err.Inv Then
+            ElseIf ret = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "口座マスタに登録済みデータがありません"
                 Exit Try
 
@@ -237,7 +237,7 @@ Module TransferRequestData
     '----------------------------------------------------------------------------------------------
     Public Function Read_M02_KAISYA(ByRef PO_ErrMsg As String) As Integer
         Dim SQL As New StringBuilder
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim RetValue As Integer = -255
         Dim ds As DataSet = Nothing
 
@@ -258,7 +258,7 @@ Module TransferRequestData
                 PO_ErrMsg = "会社マスタの読み込みに失敗しました"
                 Exit Try
 
-            ElseIf ret = CommonDefinitions.Com01Err.Inv Then
+            ElseIf ret = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "会社マスタに登録済みデータがありません"
                 Exit Try
 

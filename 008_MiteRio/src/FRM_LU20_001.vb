@@ -48,7 +48,7 @@ Public Class FRM_LU20_001
     ''' </summary>
     Private Const C_DSN_PAGEROW As Integer = 54
 
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"
     Public Const C_XLS_CONVERT_MACRONM As String = "gSubConvert_FromVBReport"
 
     Private m_xlsOutRowCount As Integer     'エクセル出力、出力された行数カウント
@@ -133,7 +133,7 @@ Public Class FRM_LU20_001
 
             ' The template name follows the program ID and name, so the xlsx in gstrXlsDirNm must
             ' carry the same names. The field is Public, so it can be replaced after construction.
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx" '11.2020
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx" '11.2020
             ' Must run before ReadIni, so the saved zero-exclusion flag overrides the default. It
             ' must also run before the office combo is selected from m_Joken.TokJigyouCd below.
             MDL_LU20_Main.m_Joken.Initialize()

@@ -33,7 +33,7 @@ Module BillingClosingUpdater
     Private m_NykLst As New Generic.List(Of ReceiptHeaderData.gtypNykHd)
 
     ' 画面固有のメンバー  ---------------------
-    Private m_frmSyori As ProgressForm = Nothing            ' 処理中フォーム
+    Private m_frmSyori As FRM_COM09_001 = Nothing            ' 処理中フォーム
     Private m_LogFile As System.IO.StreamWriter = Nothing   ' 実行ログファイル
 
 #End Region
@@ -55,7 +55,7 @@ Module BillingClosingUpdater
     ''' Holds the new closing settings. SIME_YMD and KET_MD feed the recalculation, and
     ''' SIME_YMD(1..3) feed the [変更後] log line.
     ''' </summary>
-    Public g_TokskSimeYmdChkArgs As ClosingDateChecker.gtypSimeYmdChkArgs           ' 請求先マスタの締日再計算用変数
+    Public g_TokskSimeYmdChkArgs As FK01.gtypSimeYmdChkArgs           ' 請求先マスタの締日再計算用変数
     ''' <summary>
     ''' Must hold the values from before the edit. It is compared with g_Toksk to choose Skip or
     ''' Upd, and it is printed as the [変更前] line.
@@ -88,7 +88,7 @@ Module BillingClosingUpdater
         Public SEIQ_SIM_YMD As String
         Public SEIQ_KAKUTEI_YMD As String
 
-        Public SimeYmdChkArgs As ClosingDateChecker.gtypSimeYmdChkArgs
+        Public SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs
     End Structure
 
 
@@ -146,12 +146,12 @@ Module BillingClosingUpdater
 
             ' Step 0 is the read phase and step 1 the update phase. Each ShowProgress call passes
             ' the step index first, then a value out of 100.
-            m_frmSyori = New ProgressForm(PI_OwnerForm, True, _
+            m_frmSyori = New FRM_COM09_001(PI_OwnerForm, True, _
                                           New String() {"対象データ読み込み", _
                                                         "対象データ更新"})
 
             '   実行ログファイルへの書出しのため、出力ファイルを開く
-            Com05_PathBuild(ClosingDateChecker.gstrMyTmpDirNm, "マスタ締日変更_請求先[" & _
+            Com05_PathBuild(FK01.gstrMyTmpDirNm, "マスタ締日変更_請求先[" & _
                             g_Toksk.CD.Trim & "]_" & _
                             Format(Now, "yyyyMMdd_HHmmss") & ".log", _
                             LogFileNm)
@@ -197,7 +197,7 @@ Module BillingClosingUpdater
 
 
             '   更新用トランザクション開始
-            If (ClosingDateChecker.gcnnMain.BeginTrans <> DatabaseDefinitions.Com01Err.NO_ERR) Then
+            If (FK01.gcnnMain.BeginTrans <> Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo PROC_EXIT
             End If
@@ -207,7 +207,7 @@ Module BillingClosingUpdater
             TrStart = True
 
             '   データベースの現在日時を、新旧締日以外のデータ更新に使用
-            sysTime = ClosingDateChecker.gcnnMain.GetSvrTime(False)
+            sysTime = FK01.gcnnMain.GetSvrTime(False)
 
             '   売上データの更新
             rtn = UpdateUriData(sysTime, PO_ErrMsg)
@@ -253,7 +253,7 @@ Module BillingClosingUpdater
             m_frmSyori.ShowProgress(1, 100, 100)   ' 10 / 10 = 100%
 
             '   更新終了
-            ClosingDateChecker.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             TrStart = False
 
             SimeYmdUpd_Seiq = 0
@@ -275,7 +275,7 @@ PROC_EXIT:
             If TrStart Then
                 ' Runs for errors, cancel and exceptions alike, because TrStart is cleared only
                 ' after Commit.
-                ClosingDateChecker.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 TrStart = False
             End If
 
@@ -376,8 +376,8 @@ PROC_EXIT:
                         NewSimeYmd = Com06_DDto99(MDL_Main.g_Target.NewSimeYmd_1st)
                     Else
                         With g_TokskSimeYmdChkArgs
-                            rtn = ClosingDateChecker.FK01_CalcSimeYmd(UriHd.DEN_YMD, _
-                                                                      ClosingDefinitions.genmSimeType.Tuki, _
+                            rtn = FK01.FK01_CalcSimeYmd(UriHd.DEN_YMD, _
+                                                                      FKDef.genmSimeType.Tuki, _
                                                                       .SIME_YMD, _
                                                                       .KET_MD, _
                                                                       NewSimeYmd)
@@ -494,8 +494,8 @@ PROC_EXIT:
                     NewSimeYmd = Com06_DDto99(MDL_Main.g_Target.NewSimeYmd_1st)
                 Else
                     With g_TokskSimeYmdChkArgs
-                        rtn = ClosingDateChecker.FK01_CalcSimeYmd(NykHd.DEN_YMD, _
-                                                                  ClosingDefinitions.genmSimeType.Tuki, _
+                        rtn = FK01.FK01_CalcSimeYmd(NykHd.DEN_YMD, _
+                                                                  FKDef.genmSimeType.Tuki, _
                                                                   .SIME_YMD, _
                                                                   .KET_MD, _
                                                                   NewSimeYmd)
@@ -707,7 +707,7 @@ PROC_EXIT:
         DeleteKaisyuYoteiData = -255
 
         Dim sb As New Text.StringBuilder
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim DelCnt As Integer = 0
 
         Try
@@ -726,14 +726,14 @@ PROC_EXIT:
             ' The comparison is on text, so the Com06_DDto99 form must sort the same way as the
             ' column's values.
             sb.AppendLine(" SIME_YMD > '" & Replace(Com06_DDto99(g_Target.OldSimeYmd_Limit), "'", "''") & "' AND ")       ' 変更前最終締日より後
-            sb.AppendLine(" KAISYA_CD = '" & Replace(ClosingDateChecker.gstrKaiCd, "'", "''") & "' ")
+            sb.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
             ' DelCnt receives the number of rows removed. Zero rows is still success.
-            rtn = ClosingDateChecker.gcnnMain.RunSql(sb.ToString, DelCnt)
-            If rtn <> DatabaseDefinitions.Com01Err.NO_ERR Then
+            rtn = FK01.gcnnMain.RunSql(sb.ToString, DelCnt)
+            If rtn <> Com01Def.Com01Err.Ok Then
                 ' A lock error gets its own message, telling the user that another process holds
                 ' the rows.
-                If rtn = DatabaseDefinitions.Com01Err.LockErr Then
+                If rtn = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(回収予定データ　請求先コード[" & g_Toksk.CD.Trim & "]　請求締日[" & g_Target.OldSimeYmd_Limit & "超])"
                 Else

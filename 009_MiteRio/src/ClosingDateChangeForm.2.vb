@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 
 
 Partial Public Class ClosingDateChangeForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     Private m_Yobidasimoto_Handle As Integer = 0
     Private m_sKnskInitJigyouCd As String = ""
@@ -83,7 +83,7 @@ Partial Public Class ClosingDateChangeForm
 
             '初期処理
 
-            If gunyKNSK_INIT_JIGYOU = ClosingDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 'ログイン事業を初期表示
                 m_sKnskInitJigyouCd = gstrInpJigyou
             End If
@@ -119,7 +119,7 @@ Partial Public Class ClosingDateChangeForm
             txtTargetCd.Modified = False
             lblTargetRm.Text = ""
 
-            Set_lblSimeType(ClosingDefinitions.genmSimeType.Tuki)
+            Set_lblSimeType(FKDef.genmSimeType.Tuki)
 
             g_Toksk.Initialize(False)
             g_TokskSimeYmdChkArgs.Initialize()

@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 
 
 Partial Public Class ClosingDateChangeForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' A full-width space typed into the code box is swallowed and replayed as a half-width Space
@@ -63,7 +63,7 @@ Partial Public Class ClosingDateChangeForm
         ' blank box.
         Me.txtTargetCd.Modified = False
         Me.lblTargetRm.Text = ""
-        Call Set_lblSimeType(ClosingDefinitions.genmSimeType.Tuki)
+        Call Set_lblSimeType(FKDef.genmSimeType.Tuki)
 
         ' Both master records and their closing-date check arguments are reset whichever type was
         ' chosen.
@@ -145,7 +145,7 @@ Partial Public Class ClosingDateChangeForm
                     '明細入力へ
                     If Me.txtTargetCd.Text.Trim <> "" Then
                         ' Logs the chosen master and code before switching to detail input.
-                        ClosingDateChecker.FK01_WriteOpeLog("実行", "対象マスタ名: 支払先 , 対象コード: " & Me.txtTargetCd.Text)
+                        FK01.FK01_WriteOpeLog("実行", "対象マスタ名: 支払先 , 対象コード: " & Me.txtTargetCd.Text)
                         Call SubModeSyousaiInp()
                     End If
 
@@ -201,7 +201,7 @@ Partial Public Class ClosingDateChangeForm
 
                     '明細入力へ
                     If Me.txtTargetCd.Text.Trim <> "" Then
-                        ClosingDateChecker.FK01_WriteOpeLog("表示", "対象マスタ名: 請求先, 対象コード: " & Me.txtTargetCd.Text)
+                        FK01.FK01_WriteOpeLog("表示", "対象マスタ名: 請求先, 対象コード: " & Me.txtTargetCd.Text)
                         Call SubModeSyousaiInp()
                     End If
 
@@ -242,7 +242,7 @@ Partial Public Class ClosingDateChangeForm
                 Else
                     Me.txtTargetCd.Text = ""
                     Me.lblTargetRm.Text = ""
-                    Call Set_lblSimeType(ClosingDefinitions.genmSimeType.Tuki)
+                    Call Set_lblSimeType(FKDef.genmSimeType.Tuki)
                 End If
 
             Else
@@ -256,7 +256,7 @@ Partial Public Class ClosingDateChangeForm
                 Else
                     Me.txtTargetCd.Text = ""
                     Me.lblTargetRm.Text = ""
-                    Call Set_lblSimeType(ClosingDefinitions.genmSimeType.Tuki)
+                    Call Set_lblSimeType(FKDef.genmSimeType.Tuki)
                 End If
 
             End If
@@ -264,7 +264,7 @@ Partial Public Class ClosingDateChangeForm
         Else
             Me.txtTargetCd.Text = ""
             Me.lblTargetRm.Text = ""
-            Call Set_lblSimeType(ClosingDefinitions.genmSimeType.Tuki)
+            Call Set_lblSimeType(FKDef.genmSimeType.Tuki)
         End If
 
         ' Reset on every path so the next focus loss does not repeat the lookup.
@@ -332,7 +332,7 @@ Partial Public Class ClosingDateChangeForm
                 e.Handled = True
 
                 ' Passing Not e.Shift makes Shift+Enter move focus in the opposite direction.
-                Call CommonControls.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                Call Com09.SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
             End If
         End If
     End Sub
@@ -371,7 +371,7 @@ Partial Public Class ClosingDateChangeForm
                                            .SimeYmdChkArgs.SIME_YMD(1), .SimeYmdChkArgs.SIME_YMD(2), .SimeYmdChkArgs.SIME_YMD(3), _
                                            "", "", False, g_Target.OldSimeYmd_Limit, msg) = 0 Then
 
-                            Me.lblOldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                            Me.lblOldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                             ' The next day comes from parsing the slash-formatted label back into
                             ' a Date and adding one day. A limit on the last day of a month
                             ' becomes the 1st of the next month, and 31 December rolls into the
@@ -381,7 +381,7 @@ Partial Public Class ClosingDateChangeForm
                             ' Stored as yyyyMMdd, the same form as OldSimeYmd_Limit, then
                             ' formatted again with slashes for display.
                             g_Target.NextDay_Of_OldSimeYmd_Limit = Format(dt, "yyyyMMdd")
-                            Me.lblNextDay_Of_OldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                            Me.lblNextDay_Of_OldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                         Else
                             MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             msg = ""
@@ -396,11 +396,11 @@ Partial Public Class ClosingDateChangeForm
                         If Calc_PreSimeYmd(Me.txtNewSimeYmd_1st.Text, g_Toksk.SIME_TYPE, .SimeYmdChkArgs.SIME_YMD(1), .SimeYmdChkArgs.SIME_YMD(2), .SimeYmdChkArgs.SIME_YMD(3), _
                                            .CHUKET_MD, .HONKET_MD, True, g_Target.OldSimeYmd_Limit, msg) = 0 Then
 
-                            Me.lblOldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                            Me.lblOldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                             Dim dt As Date = CDate(Me.lblOldSimeYmd_Limit.Text)
                             dt = DateAdd(DateInterval.DayOfYear, 1, dt)
                             g_Target.NextDay_Of_OldSimeYmd_Limit = Format(dt, "yyyyMMdd")
-                            Me.lblNextDay_Of_OldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                            Me.lblNextDay_Of_OldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                         Else
                             MessageBox.Show(msg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             msg = ""
@@ -475,8 +475,8 @@ Partial Public Class ClosingDateChangeForm
     '-----------------------------------------------
     Private Sub SetNrmCtlProperty()
         With Me.txtTargetCd
-            .Format = ClosingDateChecker.gusrEditerCharSet_MstCd.Format
-            .ImeMode = ClosingDateChecker.gusrEditerCharSet_MstCd.ImeMode
+            .Format = FK01.gusrEditerCharSet_MstCd.Format
+            .ImeMode = FK01.gusrEditerCharSet_MstCd.ImeMode
             ' Codes are limited to 14 characters.
             .MaxLength = 14
         End With
@@ -672,8 +672,8 @@ Partial Public Class ClosingDateChangeForm
                     End With
                     ' For weekly closing only the first old closing day and its collection code
                     ' stay visible. The new second and third closing combos are not affected.
-                    If (g_Target.MstType = MstType.Seqsk AndAlso g_Toksk.SIME_TYPE = ClosingDefinitions.genmSimeType.Syu) OrElse _
-                       (g_Target.MstType = MstType.Sihsk AndAlso g_Sirsk.SIME_TYPE = ClosingDefinitions.genmSimeType.Syu) Then
+                    If (g_Target.MstType = MstType.Seqsk AndAlso g_Toksk.SIME_TYPE = FKDef.genmSimeType.Syu) OrElse _
+                       (g_Target.MstType = MstType.Sihsk AndAlso g_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu) Then
                         lblSimeYmd2_Old_Title.Visible = False
                         lblSimeYmd2_Old.Visible = False
                         lblKaisyuCd2_Old.Visible = False

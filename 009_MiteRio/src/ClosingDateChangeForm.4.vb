@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ClosingDateChangeForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "FUNCTION-LOCAL"
 
@@ -156,12 +156,12 @@ Partial Public Class ClosingDateChangeForm
     ''' </summary>
     ''' <param name="PI_SimeType">締日区分</param>
     ''' <remarks></remarks>
-    Private Sub Set_lblSimeType(ByVal PI_SimeType As ClosingDefinitions.genmSimeType)
+    Private Sub Set_lblSimeType(ByVal PI_SimeType As FKDef.genmSimeType)
 
         Select Case PI_SimeType
-            Case ClosingDefinitions.genmSimeType.Syu
+            Case FKDef.genmSimeType.Syu
                 lblSimeTypeNm.Text = "週締め"
-            Case ClosingDefinitions.genmSimeType.Tudo
+            Case FKDef.genmSimeType.Tudo
                 ' The Tudo wording depends on g_Target.MstType, so the target type must be set
                 ' before this call.
                 If g_Target.MstType = MstType.Sihsk Then
@@ -197,8 +197,8 @@ Partial Public Class ClosingDateChangeForm
                  cboSimeYmd3_New.Name
                 ' The hint follows the SIME_TYPE of whichever master is targeted. Codes 91 to 97
                 ' match the weekly list built in SubModeSyousaiInp.
-                If (g_Target.MstType = MstType.Seiksk AndAlso g_Toksk.SIME_TYPE = ClosingDefinitions.genmSimeType.Syu) OrElse _
-                   (g_Target.MstType = MstType.Sihsk AndAlso g_Sirsk.SIME_TYPE = ClosingDefinitions.genmSimeType.Syu) Then
+                If (g_Target.MstType = MstType.Seiksk AndAlso g_Toksk.SIME_TYPE = FKDef.genmSimeType.Syu) OrElse _
+                   (g_Target.MstType = MstType.Sihsk AndAlso g_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu) Then
                     lblSetumei.Text = "【締日】リストから選択してください。91=月曜、92=火曜、93=水曜、94=木曜、95=金曜、96=土曜、97=日曜です"
                 Else
                     lblSetumei.Text = "【締日】リストから選択してください。末日は99です。締日１は必須入力です"
@@ -267,7 +267,7 @@ Partial Public Class ClosingDateChangeForm
             lblTargetRm.Text = ""
 
             ' This follows the g_Target reset, which the Tudo wording depends on.
-            Set_lblSimeType(ClosingDefinitions.genmSimeType.Tuki)
+            Set_lblSimeType(FKDef.genmSimeType.Tuki)
 
             ' Both masters and their check arguments are reset, whichever type is selected.
             g_Toksk.Initialize(False)
@@ -297,7 +297,7 @@ Partial Public Class ClosingDateChangeForm
                    wCtl.Enabled = True Then
                     wCtl.Focus()
                 Else
-                    CommonControls.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 wCtl = Nothing
             Catch ex As Exception
@@ -376,7 +376,7 @@ Partial Public Class ClosingDateChangeForm
                 If g_SirskOld.SHA_SIM_YMD.Trim = "" Then
                     lblSeiqSimYmd.Text = ""
                 Else
-                    lblSeiqSimYmd.Text = DateFormatUtility.ToYMDFormat(DateFormatUtility.Com06_99toDD(g_SirskOld.SHA_SIM_YMD), DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                    lblSeiqSimYmd.Text = Com06.ToYMDFormat(Com06.Com06_99toDD(g_SirskOld.SHA_SIM_YMD), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 End If
                 ' 旧支払確定日
                 lblSeiqKakuteiYmd.Text = ""
@@ -387,7 +387,7 @@ Partial Public Class ClosingDateChangeForm
                     ' so it is cleared first to avoid stacking entries. Weekly gives 7 items, 91
                     ' to 97. Monthly gives 28 items: 1 to 27 plus 99.
                     .Items.Clear()
-                    If g_Sirsk.SIME_TYPE = ClosingDefinitions.genmSimeType.Syu Then
+                    If g_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                         ' 週締め
                         For i As Integer = 91 To 97
                             .AddList(Format(i, "00"), i)
@@ -476,19 +476,19 @@ Partial Public Class ClosingDateChangeForm
                 If g_TokskOld.SEIQ_SIM_YMD.Trim = "" Then
                     lblSeiqSimYmd.Text = ""
                 Else
-                    lblSeiqSimYmd.Text = DateFormatUtility.ToYMDFormat(DateFormatUtility.Com06_99toDD(g_TokskOld.SEIQ_SIM_YMD), DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                    lblSeiqSimYmd.Text = Com06.ToYMDFormat(Com06.Com06_99toDD(g_TokskOld.SEIQ_SIM_YMD), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 End If
                 ' 旧請求確定日
                 If g_TokskOld.SEIQ_KAKUTEI_YMD.Trim = "" Then
                     lblSeiqKakuteiYmd.Text = ""
                 Else
-                    lblSeiqKakuteiYmd.Text = DateFormatUtility.ToYMDFormat(DateFormatUtility.Com06_99toDD(g_TokskOld.SEIQ_KAKUTEI_YMD), DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                    lblSeiqKakuteiYmd.Text = Com06.ToYMDFormat(Com06.Com06_99toDD(g_TokskOld.SEIQ_KAKUTEI_YMD), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 End If
 
                 ' 新締日1
                 With cboSimeYmd1_New
                     .Items.Clear()
-                    If g_Toksk.SIME_TYPE = ClosingDefinitions.genmSimeType.Syu Then
+                    If g_Toksk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                         ' 週締め
                         For i As Integer = 91 To 97
                             .AddList(Format(i, "00"), i)
@@ -554,7 +554,7 @@ Partial Public Class ClosingDateChangeForm
                    wCtl.Enabled = True Then
                     wCtl.Focus()
                 Else
-                    CommonControls.SetFocusToNextControl(Me, pnlSyousai, True, True, True)
+                    Com09.SetFocusToNextControl(Me, pnlSyousai, True, True, True)
                 End If
                 wCtl = Nothing
             Catch ex As Exception

@@ -1,5 +1,5 @@
 Partial Public Class ClosingDateChangeForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "#Sub"
 
@@ -41,7 +41,7 @@ Partial Public Class ClosingDateChangeForm
                 If Not VO_ErrCtl Is Nothing AndAlso VO_ErrCtl.Enabled Then
                     VO_ErrCtl.Focus()
                 Else
-                    Call CommonControls.SetFocusToNextControl(Me, Me.pnlSyousai, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, Me.pnlSyousai, True, True, True)
                 End If
                 VO_ErrCtl = Nothing
             Catch ex As Exception
@@ -130,7 +130,7 @@ Partial Public Class ClosingDateChangeForm
                         PO_ErrMsg = "入力された仕入先は仕入先登録時に支払先として設定されていません。"
                         ' Per-transaction payment has no closing dates to change.
                         Exit Function
-                    ElseIf MDL_F71_Siha.g_Sirsk.SIME_TYPE = ClosingDefinitions.genmSimeType.Tudo Then
+                    ElseIf MDL_F71_Siha.g_Sirsk.SIME_TYPE = FKDef.genmSimeType.Tudo Then
                         '都度支払はエラー
 
                         PO_FocusCtl = Me.txtTargetCd
@@ -164,7 +164,7 @@ Partial Public Class ClosingDateChangeForm
                         PO_FocusCtl = Me.txtTargetCd
                         PO_ErrMsg = "入力された得意先は得意先登録時に請求先として設定されていません。"
                         Exit Function
-                    ElseIf BillingClosingUpdater.g_Toksk.SIME_TYPE = ClosingDefinitions.genmSimeType.Tudo Then
+                    ElseIf BillingClosingUpdater.g_Toksk.SIME_TYPE = FKDef.genmSimeType.Tudo Then
                         '都度請求はエラー
                         PO_FocusCtl = Me.txtTargetCd
                         PO_ErrMsg = "入力された得意先は締切形式が都度請求となっています。"
@@ -416,7 +416,7 @@ Partial Public Class ClosingDateChangeForm
         End Select
 
         '操作ログ出力
-        Call ClosingDateChecker.FK01_WriteOpeLog("実行", "対象マスタ名: " & VE_MstName & ", 対象コード: " & txtTargetCd.Text)
+        Call FK01.FK01_WriteOpeLog("実行", "対象マスタ名: " & VE_MstName & ", 対象コード: " & txtTargetCd.Text)
 
         Try
 
@@ -453,7 +453,7 @@ Partial Public Class ClosingDateChangeForm
         Finally
 
             ' This runs whether the update succeeded or not.
-            Call ClosingDateChecker.FK01_FncToTopGamen(Me.Handle, "")
+            Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
             '他の子ウインドウへの連動表示を再開
             Me.Enabled = True

@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Partial Public Class ClosingDateChangeForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 入力内容チェック汎用①
@@ -13,7 +13,7 @@ Partial Public Class ClosingDateChangeForm
         ' FUNCTION_ERR, because intRtn keeps that starting value until the end. Missing-field
         ' checks return CONDITION_ERR explicitly. On failure PO_FocusCtl names the control to
         ' focus and PO_ErrMsg holds the text to show.
-        Dim intRtn As Integer = ClosingDateChecker.FUNCTION_ERR
+        Dim intRtn As Integer = FK01.FUNCTION_ERR
         Dim intChkRtn As Integer
         Try
 
@@ -61,17 +61,17 @@ Partial Public Class ClosingDateChangeForm
                         ' jumps past the shared checks further down.
                         PO_FocusCtl = txtKaisyuCd1_New
                         PO_ErrMsg = "月締めの回収方法を指定してください"
-                        Return ClosingDateChecker.CONDITION_ERR
+                        Return FK01.CONDITION_ERR
                     End If
                     If cboSimeYmd2_New.SelectedIndex <> 0 And txtKaisyuCd2_New.Text = "" Then
                         PO_FocusCtl = txtKaisyuCd2_New
                         PO_ErrMsg = "締日２の回収方法を指定してください"
-                        Return ClosingDateChecker.CONDITION_ERR
+                        Return FK01.CONDITION_ERR
                     End If
                     If cboSimeYmd3_New.SelectedIndex <> 0 And txtKaisyuCd3_New.Text = "" Then
                         PO_FocusCtl = txtKaisyuCd3_New
                         PO_ErrMsg = "締日３の回収方法を指定してください"
-                        Return ClosingDateChecker.CONDITION_ERR
+                        Return FK01.CONDITION_ERR
                     End If
                     ' End Ver.7.9.2 2013/3/14 回収方法チェック追加
 
@@ -96,15 +96,15 @@ Partial Public Class ClosingDateChangeForm
                         ' Days are padded to two digits, e.g. 5 becomes "05". Days are compared
                         ' and concatenated as strings, so "5" would sort after "10" and give a
                         ' seven-character date.
-                        .SIME_YMD(ClosingDateChecker.IDX_SIME_1) = g_Sirsk.SIME_YMD1.ToString().PadLeft(2, "0"c)
-                        .KAISYU_CD(ClosingDateChecker.IDX_SIME_1) = Trim$(g_Sirsk.KAISYU_CD1)
-                        .KAISYU_NM(ClosingDateChecker.IDX_SIME_1) = Trim$(g_Sirsk.KAISYU_NM1)
-                        .SIME_YMD(ClosingDateChecker.IDX_SIME_2) = g_Sirsk.SIME_YMD2.ToString().PadLeft(2, "0"c)
-                        .KAISYU_CD(ClosingDateChecker.IDX_SIME_2) = Trim$(g_Sirsk.KAISYU_CD2)
-                        .KAISYU_NM(ClosingDateChecker.IDX_SIME_2) = Trim$(g_Sirsk.KAISYU_NM2)
-                        .SIME_YMD(ClosingDateChecker.IDX_SIME_3) = g_Sirsk.SIME_YMD3.ToString().PadLeft(2, "0"c)
-                        .KAISYU_CD(ClosingDateChecker.IDX_SIME_3) = Trim$(g_Sirsk.KAISYU_CD3)
-                        .KAISYU_NM(ClosingDateChecker.IDX_SIME_3) = Trim$(g_Sirsk.KAISYU_NM3)
+                        .SIME_YMD(FK01.IDX_SIME_1) = g_Sirsk.SIME_YMD1.ToString().PadLeft(2, "0"c)
+                        .KAISYU_CD(FK01.IDX_SIME_1) = Trim$(g_Sirsk.KAISYU_CD1)
+                        .KAISYU_NM(FK01.IDX_SIME_1) = Trim$(g_Sirsk.KAISYU_NM1)
+                        .SIME_YMD(FK01.IDX_SIME_2) = g_Sirsk.SIME_YMD2.ToString().PadLeft(2, "0"c)
+                        .KAISYU_CD(FK01.IDX_SIME_2) = Trim$(g_Sirsk.KAISYU_CD2)
+                        .KAISYU_NM(FK01.IDX_SIME_2) = Trim$(g_Sirsk.KAISYU_NM2)
+                        .SIME_YMD(FK01.IDX_SIME_3) = g_Sirsk.SIME_YMD3.ToString().PadLeft(2, "0"c)
+                        .KAISYU_CD(FK01.IDX_SIME_3) = Trim$(g_Sirsk.KAISYU_CD3)
+                        .KAISYU_NM(FK01.IDX_SIME_3) = Trim$(g_Sirsk.KAISYU_NM3)
                     End With
 
 
@@ -132,9 +132,9 @@ Partial Public Class ClosingDateChangeForm
                             ' dates are excluded for suppliers.
                             intChkRtn = Calc_PreSimeYmd(txtNewSimeYmd_1st.Text, _
                                                          g_Sirsk.SIME_TYPE, _
-                                                         .SimeYmdChkArgs.SIME_YMD(ClosingDateChecker.IDX_SIME_1), _
-                                                         .SimeYmdChkArgs.SIME_YMD(ClosingDateChecker.IDX_SIME_2), _
-                                                         .SimeYmdChkArgs.SIME_YMD(ClosingDateChecker.IDX_SIME_3), _
+                                                         .SimeYmdChkArgs.SIME_YMD(FK01.IDX_SIME_1), _
+                                                         .SimeYmdChkArgs.SIME_YMD(FK01.IDX_SIME_2), _
+                                                         .SimeYmdChkArgs.SIME_YMD(FK01.IDX_SIME_3), _
                                                          "", _
                                                          "", _
                                                          False, _
@@ -142,7 +142,7 @@ Partial Public Class ClosingDateChangeForm
                                                          PO_ErrMsg)
 
                             ' PO_ErrMsg already holds the message set by Calc_PreSimeYmd.
-                            If intChkRtn <> ClosingDateChecker.FUNCTION_NORMAL_END Then
+                            If intChkRtn <> FK01.FUNCTION_NORMAL_END Then
                                 '----------------------------------------------------------------------
                                 ' 取得エラー
                                 '----------------------------------------------------------------------
@@ -152,12 +152,12 @@ Partial Public Class ClosingDateChangeForm
                                 ' The next day is derived through the label text: a limit of
                                 ' yyyy0131 shows as yyyy/01/31, and adding one day gives yyyy0201.
                                 ' A limit at year end rolls into the next year.
-                                lblOldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                                lblOldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                                 ' 対象データを取得して、対象データの最終締日の翌日をセットする
                                 Dim dtmToday As Date = CDate(lblOldSimeYmd_Limit.Text)
                                 dtmToday = DateAdd(DateInterval.DayOfYear, 1, dtmToday)
                                 g_Target.NextDay_Of_OldSimeYmd_Limit = Format(dtmToday, "yyyyMMdd")
-                                lblNextDay_Of_OldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                                lblNextDay_Of_OldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                             End If
                         End With
                         ' Ver.7.7.0 2013/12/11 承認依頼 対応
@@ -165,14 +165,14 @@ Partial Public Class ClosingDateChangeForm
                         ' 変更後初回締日が締日マスタと合致しているかチェック
                         ' 今回締日に入力された締日を引数にセットする
                         '-------------------------------------------------------------------
-                        Select Case ClosingDateChecker.FK01_CheckSimeYmd(txtNewSimeYmd_1st.Text, _
+                        Select Case FK01.FK01_CheckSimeYmd(txtNewSimeYmd_1st.Text, _
                                                       g_SirskSimeYmdChkArgs, _
                                                       "", _
                                                       "", _
                                                       PO_ErrMsg)
 
                             ' The message from FK01_CheckSimeYmd is kept as is.
-                            Case ClosingDateChecker.FUNCTION_ERR
+                            Case FK01.FUNCTION_ERR
                                 '----------------------------------------------------------------------
                                 ' 日付チェックエラー
                                 '----------------------------------------------------------------------
@@ -180,7 +180,7 @@ Partial Public Class ClosingDateChangeForm
                                 Return intRtn
                             ' This also returns FUNCTION_ERR, not CONDITION_ERR; only the message
                             ' differs from the case above.
-                            Case ClosingDateChecker.CONDITION_ERR
+                            Case FK01.CONDITION_ERR
                                 '----------------------------------------------------------------------
                                 ' 日付チェックエラー
                                 '----------------------------------------------------------------------
@@ -188,7 +188,7 @@ Partial Public Class ClosingDateChangeForm
                                 PO_ErrMsg = "変更後初回締日が、変更後の締日条件に合致していません。"
                                 Return intRtn
                             ' Falls through to the last-payment-closing check.
-                            Case ClosingDateChecker.FUNCTION_NORMAL_END
+                            Case FK01.FUNCTION_NORMAL_END
 
                         End Select
 
@@ -196,15 +196,15 @@ Partial Public Class ClosingDateChangeForm
                         ' closing date exists. Both sides go through Com06_DDto99, so the
                         ' eight-digit strings compare in date order. A date equal to the last
                         ' payment closing date is rejected as well.
-                        If ClosingDateChecker.gunySIHAKYOKA_KBN = 0 AndAlso
+                        If FK01.gunySIHAKYOKA_KBN = 0 AndAlso
                            g_SirskOld.SHA_SIM_YMD.Trim <> "" AndAlso
-                           DateFormatUtility.Com06_DDto99(txtNewSimeYmd_1st.Text) <= DateFormatUtility.Com06_DDto99(g_SirskOld.SHA_SIM_YMD) Then
+                           Com06.Com06_DDto99(txtNewSimeYmd_1st.Text) <= Com06.Com06_DDto99(g_SirskOld.SHA_SIM_YMD) Then
                             '----------------------------------------------------------------------
                             ' エラー返却
                             '----------------------------------------------------------------------
                             PO_FocusCtl = txtNewSimeYmd_1st
                             PO_ErrMsg = "変更後初回締日には最終支払締切日以前の日付を指定することはできません。"
-                            Return ClosingDateChecker.CONDITION_ERR
+                            Return FK01.CONDITION_ERR
                         End If
                         ' End Ver.7.7.0 2013/12/11 承認依頼 対応
                     End If
@@ -267,7 +267,7 @@ Partial Public Class ClosingDateChangeForm
                 If cboChuketDD_New.SelectedIndex = 0 Then
                     PO_FocusCtl = cboChuketDD_New
                     PO_ErrMsg = "中間決算日を指定してください"
-                    Return ClosingDateChecker.CONDITION_ERR
+                    Return FK01.CONDITION_ERR
                 End If
             Else
                 ' With no month chosen the day is reset, so a stray day is not joined into
@@ -279,7 +279,7 @@ Partial Public Class ClosingDateChangeForm
                 If cboHonketDD_New.SelectedIndex = 0 Then
                     PO_FocusCtl = cboHonketDD_New
                     PO_ErrMsg = "本決算日を指定してください"
-                    Return ClosingDateChecker.CONDITION_ERR
+                    Return FK01.CONDITION_ERR
                 End If
             Else
                 ' With no month chosen the day is reset, so a stray day is not joined into
@@ -294,7 +294,7 @@ Partial Public Class ClosingDateChangeForm
                 ' months in the same order.
                 PO_FocusCtl = cboChuketMM_New
                 PO_ErrMsg = "中間決算と本決算の月が同じです。別の月を指定してください"
-                Return ClosingDateChecker.CONDITION_ERR
+                Return FK01.CONDITION_ERR
             End If
 
             ' 回収方法チェック
@@ -302,31 +302,31 @@ Partial Public Class ClosingDateChangeForm
                 ' This applies to customers of every closing type.
                 PO_FocusCtl = txtKaisyuCd1_New
                 PO_ErrMsg = "月締めの回収方法を指定してください"
-                Return ClosingDateChecker.CONDITION_ERR
+                Return FK01.CONDITION_ERR
             End If
             If cboSimeYmd2_New.SelectedIndex <> 0 And txtKaisyuCd2_New.Text = "" Then
                 PO_FocusCtl = txtKaisyuCd2_New
                 PO_ErrMsg = "締日２の回収方法を指定してください"
-                Return ClosingDateChecker.CONDITION_ERR
+                Return FK01.CONDITION_ERR
             End If
             If cboSimeYmd3_New.SelectedIndex <> 0 And txtKaisyuCd3_New.Text = "" Then
                 PO_FocusCtl = txtKaisyuCd3_New
                 PO_ErrMsg = "締日３の回収方法を指定してください"
-                Return ClosingDateChecker.CONDITION_ERR
+                Return FK01.CONDITION_ERR
             End If
 
             ' 中間決算があるのに中間決算回収方法名無しの場合エラー
             If cboChuketMM_New.SelectedIndex <> 0 And txtChuketKaisyuCd_New.Text = "" Then
                 PO_FocusCtl = txtChuketKaisyuCd_New
                 PO_ErrMsg = "中間決算の回収方法を指定してください"
-                Return ClosingDateChecker.CONDITION_ERR
+                Return FK01.CONDITION_ERR
             End If
 
             ' 本決算があるのに本決算回収方法名無しの場合エラー
             If cboHonketMM_New.SelectedIndex <> 0 And txtHonketKaisyuCd_New.Text = "" Then
                 PO_FocusCtl = txtHonketKaisyuCd_New
                 PO_ErrMsg = "本決算の回収方法を指定してください"
-                Return ClosingDateChecker.CONDITION_ERR
+                Return FK01.CONDITION_ERR
             End If
 
             ' 今回締日②③取得
@@ -352,15 +352,15 @@ Partial Public Class ClosingDateChangeForm
             End With
 
             With g_TokskSimeYmdChkArgs
-                .SIME_YMD(ClosingDateChecker.IDX_SIME_1) = g_Toksk.SIME_YMD1.ToString().PadLeft(2, "0"c)
-                .KAISYU_CD(ClosingDateChecker.IDX_SIME_1) = Trim$(g_Toksk.KAISYU_CD1)
-                .KAISYU_NM(ClosingDateChecker.IDX_SIME_1) = Trim$(g_Toksk.KAISYU_NM1)
-                .SIME_YMD(ClosingDateChecker.IDX_SIME_2) = g_Toksk.SIME_YMD2.ToString().PadLeft(2, "0"c)
-                .KAISYU_CD(ClosingDateChecker.IDX_SIME_2) = Trim$(g_Toksk.KAISYU_CD2)
-                .KAISYU_NM(ClosingDateChecker.IDX_SIME_2) = Trim$(g_Toksk.KAISYU_NM2)
-                .SIME_YMD(ClosingDateChecker.IDX_SIME_3) = g_Toksk.SIME_YMD3.ToString().PadLeft(2, "0"c)
-                .KAISYU_CD(ClosingDateChecker.IDX_SIME_3) = Trim$(g_Toksk.KAISYU_CD3)
-                .KAISYU_NM(ClosingDateChecker.IDX_SIME_3) = Trim$(g_Toksk.KAISYU_NM3)
+                .SIME_YMD(FK01.IDX_SIME_1) = g_Toksk.SIME_YMD1.ToString().PadLeft(2, "0"c)
+                .KAISYU_CD(FK01.IDX_SIME_1) = Trim$(g_Toksk.KAISYU_CD1)
+                .KAISYU_NM(FK01.IDX_SIME_1) = Trim$(g_Toksk.KAISYU_NM1)
+                .SIME_YMD(FK01.IDX_SIME_2) = g_Toksk.SIME_YMD2.ToString().PadLeft(2, "0"c)
+                .KAISYU_CD(FK01.IDX_SIME_2) = Trim$(g_Toksk.KAISYU_CD2)
+                .KAISYU_NM(FK01.IDX_SIME_2) = Trim$(g_Toksk.KAISYU_NM2)
+                .SIME_YMD(FK01.IDX_SIME_3) = g_Toksk.SIME_YMD3.ToString().PadLeft(2, "0"c)
+                .KAISYU_CD(FK01.IDX_SIME_3) = Trim$(g_Toksk.KAISYU_CD3)
+                .KAISYU_NM(FK01.IDX_SIME_3) = Trim$(g_Toksk.KAISYU_NM3)
                 ' IDX_KET_1 holds the interim settlement and IDX_KET_2 the year-end settlement.
                 .KET_MD(IDX_KET_1) = Trim(g_Toksk.CHUKET_MD)
                 .KET_KAISYU_CD(IDX_KET_1) = Trim(g_Toksk.CHUKET_KAISYU_CD)
@@ -389,9 +389,9 @@ Partial Public Class ClosingDateChangeForm
             '-------------------------------------------------------------------
             intChkRtn = Calc_PreSimeYmd(txtNewSimeYmd_1st.Text, _
                                          g_Toksk.SIME_TYPE, _
-                                         g_TokskOld.SimeYmdChkArgs.SIME_YMD(ClosingDateChecker.IDX_SIME_1), _
-                                         g_TokskOld.SimeYmdChkArgs.SIME_YMD(ClosingDateChecker.IDX_SIME_2), _
-                                         g_TokskOld.SimeYmdChkArgs.SIME_YMD(ClosingDateChecker.IDX_SIME_3), _
+                                         g_TokskOld.SimeYmdChkArgs.SIME_YMD(FK01.IDX_SIME_1), _
+                                         g_TokskOld.SimeYmdChkArgs.SIME_YMD(FK01.IDX_SIME_2), _
+                                         g_TokskOld.SimeYmdChkArgs.SIME_YMD(FK01.IDX_SIME_3), _
                                          g_TokskOld.CHUKET_MD, _
                                          g_TokskOld.HONKET_MD, _
                                          True, _
@@ -400,19 +400,19 @@ Partial Public Class ClosingDateChangeForm
 
             ' Unlike the supplier call, this one passes the old interim and year-end dates with
             ' True, so they can become the last closing date.
-            If intChkRtn <> ClosingDateChecker.FUNCTION_NORMAL_END Then
+            If intChkRtn <> FK01.FUNCTION_NORMAL_END Then
                 '----------------------------------------------------------------------
                 ' 取得エラー
                 '----------------------------------------------------------------------
                 PO_FocusCtl = txtNewSimeYmd_1st
                 Return intRtn
             Else
-                lblOldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                lblOldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 ' 対象データを取得して、対象データの最終締日の翌日をセットする
                 Dim dtmToday As Date = CDate(lblOldSimeYmd_Limit.Text)
                 dtmToday = DateAdd(DateInterval.DayOfYear, 1, dtmToday)
                 g_Target.NextDay_Of_OldSimeYmd_Limit = Format(dtmToday, "yyyyMMdd")
-                lblNextDay_Of_OldSimeYmd_Limit.Text = DateFormatUtility.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+                lblNextDay_Of_OldSimeYmd_Limit.Text = Com06.ToYMDFormat(g_Target.NextDay_Of_OldSimeYmd_Limit, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             End If
 
             ' Ver.7.7.0 2013/12/11 承認依頼 対応
@@ -420,45 +420,45 @@ Partial Public Class ClosingDateChangeForm
             ' 変更後初回締日が締日マスタと合致しているかチェック
             ' 今回締日に入力された締日を引数にセットする
             '-------------------------------------------------------------------
-            Select Case ClosingDateChecker.FK01_CheckSimeYmd(txtNewSimeYmd_1st.Text, _
+            Select Case FK01.FK01_CheckSimeYmd(txtNewSimeYmd_1st.Text, _
                                           g_TokskSimeYmdChkArgs, _
                                           "", _
                                           "", _
                                           PO_ErrMsg)
 
-                Case ClosingDateChecker.FUNCTION_ERR
+                Case FK01.FUNCTION_ERR
                     '----------------------------------------------------------------------
                     ' 日付チェックエラー
                     '----------------------------------------------------------------------
                     PO_FocusCtl = txtNewSimeYmd_1st
                     Return intRtn
-                Case ClosingDateChecker.CONDITION_ERR
+                Case FK01.CONDITION_ERR
                     '----------------------------------------------------------------------
                     ' 日付チェックエラー
                     '----------------------------------------------------------------------
                     PO_FocusCtl = txtNewSimeYmd_1st
                     PO_ErrMsg = "変更後初回締日が、変更後の締日条件に合致していません。"
                     Return intRtn
-                Case ClosingDateChecker.FUNCTION_NORMAL_END
+                Case FK01.FUNCTION_NORMAL_END
 
             End Select
 
             ' Unlike the supplier path, this check has no flag gate. A date equal to the last
             ' billing confirmation date is rejected.
             If g_TokskOld.SEIQ_KAKUTEI_YMD.Trim <> "" AndAlso _
-               DateFormatUtility.Com06_DDto99(txtNewSimeYmd_1st.Text) <= DateFormatUtility.Com06_DDto99(g_TokskOld.SEIQ_KAKUTEI_YMD) Then
+               Com06.Com06_DDto99(txtNewSimeYmd_1st.Text) <= Com06.Com06_DDto99(g_TokskOld.SEIQ_KAKUTEI_YMD) Then
                 '----------------------------------------------------------------------
                 ' エラー返却
                 '----------------------------------------------------------------------
                 PO_FocusCtl = txtNewSimeYmd_1st
                 PO_ErrMsg = "変更後初回締日には最終請求確定日以前の日付を指定することはできません。"
-                Return ClosingDateChecker.CONDITION_ERR
+                Return FK01.CONDITION_ERR
             End If
             ' End Ver.7.7.0 2013/12/11 承認依頼 対応
 atode:
 
             ' Reached both by falling through and by the jump from the supplier path.
-            intRtn = ClosingDateChecker.FUNCTION_NORMAL_END
+            intRtn = FK01.FUNCTION_NORMAL_END
         Catch ex As Exception
 
             ' The single frame built here is this method, so the message names this class and
@@ -475,7 +475,7 @@ atode:
     ''' 変更前締末日取得処理
     ''' </summary>
     Public Function Calc_PreSimeYmd(ByVal PI_KonSimeYmd As String, _
-                                    ByRef PI_SimeType As ClosingDefinitions.genmSimeType, _
+                                    ByRef PI_SimeType As FKDef.genmSimeType, _
                                     ByRef PI_SimeYmd1 As String, _
                                     ByRef PI_SimeYmd2 As String, _
                                     ByRef PI_SimeYmd3 As String, _
@@ -487,15 +487,15 @@ atode:
 
         ' Returns the latest closing date under the given rules that falls strictly before
         ' PI_KonSimeYmd. The result is an eight-character yyyyMMdd string in PO_PreSimeYmd.
-        Dim intRtn As Integer = ClosingDateChecker.FUNCTION_ERR
+        Dim intRtn As Integer = FK01.FUNCTION_ERR
         Try
 
             ' Starts as eight blanks, so an exception before any assignment leaves a blank date,
             ' not stale input.
             PO_PreSimeYmd = Space(8)
 
-            Dim strKonSimeYmd As String = DateFormatUtility.Com06_DDto99(PI_KonSimeYmd)
-            Dim strKonSimeYmdSlash As String = DateFormatUtility.ToYMDFormat(strKonSimeYmd, DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD)
+            Dim strKonSimeYmd As String = Com06.Com06_DDto99(PI_KonSimeYmd)
+            Dim strKonSimeYmdSlash As String = Com06.ToYMDFormat(strKonSimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             ' The slash form is expected as yyyy/MM/dd: the first seven characters give yyyy/MM
             ' and the last two give the day, e.g. yyyy/03/15 gives "yyyy/03" and "15".
             Dim strKonSimeYM As String = Strings.Left(strKonSimeYmdSlash, 7)
@@ -506,10 +506,10 @@ atode:
             '----------------------------------------------------------------------
             ' 週締の場合
             '----------------------------------------------------------------------
-            If PI_SimeType = ClosingDefinitions.genmSimeType.Syu Then
+            If PI_SimeType = FKDef.genmSimeType.Syu Then
                 ' Weekday with Sunday first returns 1 for Sunday through 7 for Saturday, so Case
                 ' Else stands for Saturday.
-                Dim dtmKonSimeYmd As Date = DateFormatUtility.Com06_ToDate(DateFormatUtility.ToYMDFormat(DateFormatUtility.Com06_99toDD(PI_KonSimeYmd), DateFormatUtility.FORMAT_DATE_TYPE.SLASH_YMD), DateFormatUtility.DATESTR_TYPE.SLASH_YMD)
+                Dim dtmKonSimeYmd As Date = Com06.Com06_ToDate(Com06.ToYMDFormat(Com06.Com06_99toDD(PI_KonSimeYmd), Com06.FORMAT_DATE_TYPE.SLASH_YMD), Com06.DATESTR_TYPE.SLASH_YMD)
                 Dim strYoubi As String
                 Select Case Weekday(dtmKonSimeYmd, FirstDayOfWeek.Sunday)
                     Case 1
@@ -540,7 +540,7 @@ atode:
                     ' passed this month. For example, slot 20 with a new date on the 25th gives
                     ' the 20th of the same month.
                     PO_PreSimeYmd = Strings.Left(PI_KonSimeYmd, 6) & PI_SimeYmd1
-                    PO_PreSimeYmd = DateFormatUtility.Com06_99toDD(PO_PreSimeYmd)
+                    PO_PreSimeYmd = Com06.Com06_99toDD(PO_PreSimeYmd)
                 Else
                     ' Otherwise the closing falls in the previous month, which also covers an
                     ' equal day so the result stays strictly earlier. The month is stepped back
@@ -549,7 +549,7 @@ atode:
                     PO_PreSimeYmd = strKonSimeYM & "/01"
                     PO_PreSimeYmd = DateAdd("m", -1, PO_PreSimeYmd).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                     PO_PreSimeYmd = Strings.Left(PO_PreSimeYmd, 6) & PI_SimeYmd1
-                    PO_PreSimeYmd = DateFormatUtility.Com06_99toDD(PO_PreSimeYmd)
+                    PO_PreSimeYmd = Com06.Com06_99toDD(PO_PreSimeYmd)
                 End If
 
                 '----------------------------------------------------------------------
@@ -561,12 +561,12 @@ atode:
                     Dim strPreSimeYmd2 As String = Space(8)
                     If PI_SimeYmd2 < strKonSimeDD Then
                         strPreSimeYmd2 = Strings.Left(PI_KonSimeYmd, 6) & PI_SimeYmd2
-                        strPreSimeYmd2 = DateFormatUtility.Com06_99toDD(strPreSimeYmd2)
+                        strPreSimeYmd2 = Com06.Com06_99toDD(strPreSimeYmd2)
                     Else
                         strPreSimeYmd2 = strKonSimeYM & "/01"
                         strPreSimeYmd2 = DateAdd("m", -1, strPreSimeYmd2).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                         strPreSimeYmd2 = Strings.Left(strPreSimeYmd2, 6) & PI_SimeYmd2
-                        strPreSimeYmd2 = DateFormatUtility.Com06_99toDD(strPreSimeYmd2)
+                        strPreSimeYmd2 = Com06.Com06_99toDD(strPreSimeYmd2)
                     End If
                     ' Equal-length yyyyMMdd strings compare in date order, so this keeps the later
                     ' of the candidates.
@@ -582,12 +582,12 @@ atode:
                     Dim strPreSimeYmd3 As String = Space(8)
                     If PI_SimeYmd3 < strKonSimeDD Then
                         strPreSimeYmd3 = Strings.Left(PI_KonSimeYmd, 6) & PI_SimeYmd3
-                        strPreSimeYmd3 = DateFormatUtility.Com06_99toDD(strPreSimeYmd3)
+                        strPreSimeYmd3 = Com06.Com06_99toDD(strPreSimeYmd3)
                     Else
                         strPreSimeYmd3 = strKonSimeYM & "/01"
                         strPreSimeYmd3 = DateAdd("m", -1, strPreSimeYmd3).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                         strPreSimeYmd3 = Strings.Left(strPreSimeYmd3, 6) & PI_SimeYmd3
-                        strPreSimeYmd3 = DateFormatUtility.Com06_99toDD(strPreSimeYmd3)
+                        strPreSimeYmd3 = Com06.Com06_99toDD(strPreSimeYmd3)
                     End If
                     If PO_PreSimeYmd < strPreSimeYmd3 Then
                         PO_PreSimeYmd = strPreSimeYmd3
@@ -610,7 +610,7 @@ atode:
                     Else
                         strChuketYmd = CStr(CInt(Strings.Left(strKonSimeYmd, 4)) - 1) & PI_ChuketMD
                     End If
-                    strChuketYmd = DateFormatUtility.Com06_99toDD(strChuketYmd)
+                    strChuketYmd = Com06.Com06_99toDD(strChuketYmd)
                 Else
                     strChuketYmd = Space(8)
                 End If
@@ -622,7 +622,7 @@ atode:
                     Else
                         strHonketYmd = CStr(CInt(Strings.Left(strKonSimeYmd, 4)) - 1) & PI_HonketMD
                     End If
-                    strHonketYmd = DateFormatUtility.Com06_99toDD(strHonketYmd)
+                    strHonketYmd = Com06.Com06_99toDD(strHonketYmd)
                 Else
                     strHonketYmd = Space(8)
                 End If
@@ -637,7 +637,7 @@ atode:
                 End If
             End If
 
-            intRtn = ClosingDateChecker.FUNCTION_NORMAL_END
+            intRtn = FK01.FUNCTION_NORMAL_END
         Catch ex As Exception
 
             ' Frame 0 of a fresh stack trace is this method, so the message names this class and

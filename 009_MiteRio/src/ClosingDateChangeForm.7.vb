@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Partial Public Class ClosingDateChangeForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 
 #Region "Enum"

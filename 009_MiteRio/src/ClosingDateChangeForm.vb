@@ -7,7 +7,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ClosingDateChangeForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

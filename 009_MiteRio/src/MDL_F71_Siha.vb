@@ -4,7 +4,7 @@ Module MDL_F71_Siha
     Public PaymentDataServiceInstance As PaymentDataService
 
     Public g_Sirsk As CLS_M42_Sirsk.gtypSirsk
-    Public g_SirskSimeYmdChkArgs As ClosingDateChecker.gtypSimeYmdChkArgs
+    Public g_SirskSimeYmdChkArgs As FK01.gtypSimeYmdChkArgs
     Public g_SirskOld As typSirskOld
 
     ''' <summary>
@@ -22,7 +22,7 @@ Module MDL_F71_Siha
         Public KAISYU_CD3 As String
         Public KAISYU_NM3 As String
         Public SHA_SIM_YMD As String
-        Public SimeYmdChkArgs As ClosingDateChecker.gtypSimeYmdChkArgs
+        Public SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs
     End Structure
 
 #Region "定数定義"
@@ -49,7 +49,7 @@ Module MDL_F71_Siha
     ''' </summary>
     Private m_SirLst As New List(Of PurchaseDataService.PurchaseHeader)
     Private m_ShaLst As New List(Of PaymentDataService.PaymentHeader)
-    Private m_frmSyori As ProgressForm = Nothing
+    Private m_frmSyori As FRM_COM09_001 = Nothing
     ''' <summary>
     ''' The log file is open only for the duration of SimeYmdUpd_Siha. The WriteJikkouLog helpers
     ''' assume it is not Nothing.
@@ -97,10 +97,10 @@ Module MDL_F71_Siha
                 g_Sirsk.KousinSiji = MasterDefinitions.defKousin.Upd
             End If
 
-            m_frmSyori = New ProgressForm(PI_OwnerForm, True, New String() {"対象データ読み込み", "対象データ更新"})
+            m_frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {"対象データ読み込み", "対象データ更新"})
 
-            Call PathUtility.Com05_PathBuild( _
-                ClosingDateChecker.gstrMyTmpDirNm, _
+            Call Com05.Com05_PathBuild( _
+                FK01.gstrMyTmpDirNm, _
                 "マスタ締日変更_支払先[" & g_Sirsk.CD.Trim & "]_" & Format(Now(), "yyyyMMdd_HHmmss") & ".log", _
                 strLogFileNm _
                 )
@@ -139,12 +139,12 @@ Module MDL_F71_Siha
             ' The transaction starts only after both reads finish. A cancel or failure while
             ' reading therefore leaves the database untouched. Every write after this point is
             ' undone together if any later step fails.
-            If ClosingDateChecker.gcnnMain.BeginTrans() <> 0 Then PO_ErrMsg = "トランザクションの開始に失敗しました。" : GoTo exit_err
+            If FK01.gcnnMain.BeginTrans() <> 0 Then PO_ErrMsg = "トランザクションの開始に失敗しました。" : GoTo exit_err
             blnTrans = True
 
             ' One server timestamp is taken and passed to every slip update, so all rows changed
             ' in this run share the same maintenance time.
-            strCurDateTime = ClosingDateChecker.gcnnMain.GetSvrTime(False)
+            strCurDateTime = FK01.gcnnMain.GetSvrTime(False)
             '------------------------------------------------------------（伝票別更新）
             '仕入データ更新
             intSubRtn = UpdateSirData(strCurDateTime, PO_ErrMsg)
@@ -195,7 +195,7 @@ Module MDL_F71_Siha
 
             ' blnTrans must be cleared right after Commit. Otherwise the Finally block would roll
             ' back work that has already been committed.
-            ClosingDateChecker.gcnnMain.Commit() : blnTrans = False
+            FK01.gcnnMain.Commit() : blnTrans = False
 
             intRtn = 0
 ' Every GoTo to this label skips the Commit. intRtn stays at -255 unless a step set it to 100
@@ -211,7 +211,7 @@ exit_err:
             ' This runs on every exit path that leaves blnTrans set: error, cancel (100) or
             ' exception. Slip updates, schedule deletion and the master update are all rolled back
             ' as one unit.
-            If blnTrans = True Then ClosingDateChecker.gcnnMain.RollBack() : blnTrans = False
+            If blnTrans = True Then FK01.gcnnMain.RollBack() : blnTrans = False
 
             Try
                 ' Errors from closing the form are swallowed so that the finish record is still
@@ -297,14 +297,14 @@ exit_err:
                     ' Later slips are recalculated monthly from the new closing-day settings. This
                     ' string comparison orders dates correctly only if DEN_YMD and the converted
                     ' value share one fixed-width format.
-                    If udtSirHd.DEN_YMD <= DateFormatUtility.Com06_99toDD(g_Target.NewSimeYmd_1st) Then
+                    If udtSirHd.DEN_YMD <= Com06.Com06_99toDD(g_Target.NewSimeYmd_1st) Then
                         '旧締日最終日～新締日初回日の間 ⇒ 変更後初回支払締日
-                        strNewSimeYmd = DateFormatUtility.Com06_DDto99(g_Target.NewSimeYmd_1st)
+                        strNewSimeYmd = Com06.Com06_DDto99(g_Target.NewSimeYmd_1st)
                     Else
                         '上記以外（新締日２回目～）
-                        intSubRtn = ClosingDateChecker.FK01_CalcSimeYmd( _
+                        intSubRtn = FK01.FK01_CalcSimeYmd( _
                                     udtSirHd.DEN_YMD _
-                                    , ClosingDefinitions.genmSimeType.Tuki _
+                                    , FKDef.genmSimeType.Tuki _
                                     , g_SirskSimeYmdChkArgs.SIME_YMD _
                                     , g_SirskSimeYmdChkArgs.KET_MD _
                                     , strNewSimeYmd _
@@ -315,12 +315,12 @@ exit_err:
                             GoTo exit_err
                         End If
 
-                        strNewSimeYmd = DateFormatUtility.Com06_DDto99(strNewSimeYmd)
+                        strNewSimeYmd = Com06.Com06_DDto99(strNewSimeYmd)
                     End If
 
                     ' Both sides are compared in the same converted format. A header whose date
                     ' does not change keeps the update kind it was read with, and is only logged.
-                    If DateFormatUtility.Com06_DDto99(udtSirHd.SIME_YMD) <> strNewSimeYmd Then
+                    If Com06.Com06_DDto99(udtSirHd.SIME_YMD) <> strNewSimeYmd Then
                         udtSirHd.SIME_YMD = strNewSimeYmd
                         udtSirHd.KousinSiji = PurchaseDataService.PurchaseUpdateKind.Upd
 
@@ -407,14 +407,14 @@ exit_err:
 
                 strOldSimeYmd = udtShaHd.SIME_YMD
                 strNewSimeYmd = ""
-                If udtShaHd.DEN_YMD <= DateFormatUtility.Com06_99toDD(g_Target.NewSimeYmd_1st) Then
+                If udtShaHd.DEN_YMD <= Com06.Com06_99toDD(g_Target.NewSimeYmd_1st) Then
                     '旧締日最終日～新締日初回日の間 ⇒ 変更後初回支払締日
-                    strNewSimeYmd = DateFormatUtility.Com06_DDto99(g_Target.NewSimeYmd_1st)
+                    strNewSimeYmd = Com06.Com06_DDto99(g_Target.NewSimeYmd_1st)
                 Else
                     '上記以外（新締日２回目～）
-                    intSubRtn = ClosingDateChecker.FK01_CalcSimeYmd( _
+                    intSubRtn = FK01.FK01_CalcSimeYmd( _
                                 udtShaHd.DEN_YMD _
-                                , ClosingDefinitions.genmSimeType.Tuki _
+                                , FKDef.genmSimeType.Tuki _
                                 , g_SirskSimeYmdChkArgs.SIME_YMD _
                                 , g_SirskSimeYmdChkArgs.KET_MD _
                                 , strNewSimeYmd _
@@ -425,10 +425,10 @@ exit_err:
                         GoTo exit_err
                     End If
 
-                    strNewSimeYmd = DateFormatUtility.Com06_DDto99(strNewSimeYmd)
+                    strNewSimeYmd = Com06.Com06_DDto99(strNewSimeYmd)
                 End If
 
-                If DateFormatUtility.Com06_DDto99(udtShaHd.SIME_YMD) <> strNewSimeYmd Then
+                If Com06.Com06_DDto99(udtShaHd.SIME_YMD) <> strNewSimeYmd Then
                     udtShaHd.SIME_YMD = strNewSimeYmd
                     udtShaHd.KousinSiji = PaymentDataService.PaymentUpdateKind.Upd
 
@@ -582,7 +582,7 @@ LoopOut:
         Const FUNCTION_NAME As String = "DeleteKesaiYoteiData"
         Dim intRtn As Integer = -255
         Dim sql As New System.Text.StringBuilder
-        Dim db_err As DatabaseDefinitions.Com01Err
+        Dim db_err As Com01Def.Com01Err
         Dim lngRecCnt As Integer = 0
 
         Try
@@ -598,14 +598,14 @@ LoopOut:
             sql.AppendLine(" DATA_NO = 0 AND ")
             ' The strict ">" keeps schedule rows at or before the old closing limit. Each literal
             ' has its quotes doubled before being placed in the SQL text.
-            sql.AppendLine(" SIME_YMD > '" & Replace(DateFormatUtility.Com06_DDto99(g_Target.OldSimeYmd_Limit), "'", "''") & "' AND ")
-            sql.AppendLine(" KAISYA_CD = '" & Replace(ClosingDateChecker.gstrKaiCd, "'", "''") & "' ")
-            db_err = ClosingDateChecker.gcnnMain.RunSql(sql.ToString, lngRecCnt)
+            sql.AppendLine(" SIME_YMD > '" & Replace(Com06.Com06_DDto99(g_Target.OldSimeYmd_Limit), "'", "''") & "' AND ")
+            sql.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
+            db_err = FK01.gcnnMain.RunSql(sql.ToString, lngRecCnt)
             Select Case db_err
                 ' A lock error gets its own message so the user can tell that another process
                 ' holds the rows. Any other non-zero result is reported as a general update
                 ' failure.
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(決済予定データ" & ChrW(12288) & _
                                 "支払先コード[" & g_Sirsk.CD.Trim & "]" & ChrW(12288) & _
@@ -730,7 +730,7 @@ exit_err:
         m_LogFile.WriteLine("以下の条件で決済予定データを一括削除しました。")
         m_LogFile.WriteLine("・支払先コード ＝ '" & g_Sirsk.CD.Trim & "'")
         m_LogFile.WriteLine("・仕入データNo ＝ 0")
-        m_LogFile.WriteLine("・支払締日 ＞ '" & DateFormatUtility.Com06_DDto99(g_Target.OldSimeYmd_Limit) & "'")
+        m_LogFile.WriteLine("・支払締日 ＞ '" & Com06.Com06_DDto99(g_Target.OldSimeYmd_Limit) & "'")
         m_LogFile.WriteLine("")
         m_LogFile.WriteLine("削除された件数は " & PI_DelCnt & " 件です。")
     End Sub

@@ -57,14 +57,14 @@ Public Module MDL_Main
                 gstrPgID = C_PG_ID
 
                 '定型手順 起動時処理
-                If ClosingDateChecker.FK01_Initialize(True, sMsg) = 0 Then
+                If FK01.FK01_Initialize(True, sMsg) = 0 Then
                 Else
                     ' Finally still runs, showing any non-empty sMsg and releasing the mutex.
                     Exit Sub
                 End If
 
                 '操作ログ出力(プログラム起動)
-                Call ClosingDateChecker.FK01_WriteOpeLog("起動", "")
+                Call FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim frm As New ClosingDateChangeForm
                 'frmコールがAbortの場合[xボタンは、Initializeで設定したAbortDialog]は、アプリケーションを起動しない
@@ -75,7 +75,7 @@ Public Module MDL_Main
                 End If
 
                 '定型手順 終了時処理
-                ClosingDateChecker.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception

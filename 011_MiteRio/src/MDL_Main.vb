@@ -61,16 +61,16 @@ Module MDL_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'PG_ID
-                AppGlobals.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 'FK共通部品を使用する場合はコール
-                If AppGlobals.FK01_Initialize(True, strERR_MSG) <> 0 Then
+                If FK01.FK01_Initialize(True, strERR_MSG) <> 0 Then
                     ' Finally still runs here: it shows strERR_MSG if it is non-empty and releases
                     ' the mutex. FK01_Finalize is skipped.
                     Exit Sub
                 End If
 
                 ' 操作ログ出力
-                AppGlobals.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim fwed As New PurchaseHistoryForm
                 ' Abort means no message loop is started and the form is only disposed.
@@ -82,7 +82,7 @@ Module MDL_Main
                 End If
                 'FK共通部品を使用する場合はコール
 
-                AppGlobals.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

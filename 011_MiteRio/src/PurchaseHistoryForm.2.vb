@@ -1,9 +1,9 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
-    Private m_SpdRowBakcColor_Upper As Color = AppGlobals.gcolorLightBlue
+    Private m_SpdRowBakcColor_Upper As Color = FK01.gcolorLightBlue
     Private m_SpdRowBakcColor_Lower As Color = Color.White
     Private m_bAutoDenpyoBox As Boolean = False
 
@@ -14,7 +14,7 @@ Partial Public Class PurchaseHistoryForm
     '仕入先
 
     '通貨
-    Private _tukaList As New List(Of CurrencyModule.CurrencyInfo)
+    Private _tukaList As New List(Of MDL_FK25.CurrencyInfo)
 
     '履歴
     Private m_Rireki As New List(Of PurchaseHeader)
@@ -44,7 +44,7 @@ Partial Public Class PurchaseHistoryForm
             If SetSpdInfo(strMsg) <> 0 Then Exit Sub
 
             '=== 20240425 === ADD-S
-            m_clsSirsk = New CLS_M42_Sirsk(AppGlobals.gcnnMain)
+            m_clsSirsk = New CLS_M42_Sirsk(FK01.gcnnMain)
             '=== 20240425 === ADD-E
 
         Catch ex As Exception
@@ -64,7 +64,7 @@ Partial Public Class PurchaseHistoryForm
     End Sub
 
     Private Sub FRM_DR31_001_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim IniPath As String = AppGlobals.gstrMyPgIniFullPath
+        Dim IniPath As String = FK01.gstrMyPgIniFullPath
         Dim IniSection As String = Me.Name
         Dim IniKey As String = "WindowState"
         Dim IniData As String = ""
@@ -77,14 +77,14 @@ Partial Public Class PurchaseHistoryForm
         ' and shows whatever message the failing step left in strMsg.
         Dim bComp As Boolean = False        '完了フラグ
         Try
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsg) < 0 Then Exit Sub
 
             'ショートカットキー設定
             lngRtn = SetShortcutsAll(strMsg)
             If lngRtn <> 0 Then Exit Sub
 
             '通貨  Formload処理へ
-            lngRtn = CurrencyModule.FK25_SetTukaLst(_tukaList, 0, strMsg, Nothing)
+            lngRtn = MDL_FK25.FK25_SetTukaLst(_tukaList, 0, strMsg, Nothing)
             If lngRtn <> 0 Then
                 ' Return value 15 gets its own fixed message. Any other non-zero value shows the
                 ' message the call itself set.
@@ -108,7 +108,7 @@ Partial Public Class PurchaseHistoryForm
             If lngRtn <> 0 Then Exit Sub
 
             '画面の位置、サイズを復元する
-            lngRtn = IniFileHelper.Com05_IniGet(IniPath, IniSection, "WindowState", IniData)
+            lngRtn = Com05.Com05_IniGet(IniPath, IniSection, "WindowState", IniData)
             ' If the WindowState entry can't be read or isn't numeric, the form keeps its designer
             ' position and size.
             If lngRtn = 0 Then
@@ -122,19 +122,19 @@ Partial Public Class PurchaseHistoryForm
                             Me.WindowState = FormWindowState.Maximized
                         Case Else
 
-                            lngRtn = IniFileHelper.Com05_IniGet(IniPath, IniSection, "GamenLeft", IniData)
+                            lngRtn = Com05.Com05_IniGet(IniPath, IniSection, "GamenLeft", IniData)
                             ' Each coordinate is applied only if it reads and is numeric, so one
                             ' bad entry doesn't block the others. A numeric value too large for
                             ' Integer makes CInt throw, which ends Load in the error state.
                             If lngRtn = 0 Then If IsNumeric(IniData) Then Me.Left = CInt(IniData)
 
-                            lngRtn = IniFileHelper.Com05_IniGet(IniPath, IniSection, "GamenTop", IniData)
+                            lngRtn = Com05.Com05_IniGet(IniPath, IniSection, "GamenTop", IniData)
                             If lngRtn = 0 Then If IsNumeric(IniData) Then Me.Top = CInt(IniData)
 
-                            lngRtn = IniFileHelper.Com05_IniGet(IniPath, IniSection, "GamenWidth", IniData)
+                            lngRtn = Com05.Com05_IniGet(IniPath, IniSection, "GamenWidth", IniData)
                             If lngRtn = 0 Then If IsNumeric(IniData) Then Me.Width = CInt(IniData)
 
-                            lngRtn = IniFileHelper.Com05_IniGet(IniPath, IniSection, "GamenHeight", IniData)
+                            lngRtn = Com05.Com05_IniGet(IniPath, IniSection, "GamenHeight", IniData)
                             If lngRtn = 0 Then If IsNumeric(IniData) Then Me.Height = CInt(IniData)
 
                     End Select

@@ -9,7 +9,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 指定されたコントロールコレクションのコントロールを使用不能にする
@@ -324,12 +324,12 @@ Partial Public Class PurchaseHistoryForm
                 chkKeijoFl.Checked = CBool(.KEIJO_FL)
 
                 '仕入伝票区分(配賦or輸出伝票)
-                If .SIR_DEN_TYPE_FL = BusinessDefinitions.genmSirDenTypeFl.ImportCost Then
+                If .SIR_DEN_TYPE_FL = FKDef.genmSirDenTypeFl.ImportCost Then
                     '仕入区分が「配賦データ」であれば、配賦元伝票No. をセット
                     lblSirDenNo_Title.Text = "配賦先　仕入伝票No"
                     lblSirDenNo.Text = .SIR_DEN_NO
 
-                ElseIf .SIR_DEN_TYPE_FL = BusinessDefinitions.genmSirDenTypeFl.ExportCost Then
+                ElseIf .SIR_DEN_TYPE_FL = FKDef.genmSirDenTypeFl.ExportCost Then
                     '仕入区分が「輸出」であれば、売上伝票No.(輸入元) をセット
                     lblSirDenNo_Title.Text = "配賦先　売上伝票No"
                     lblSirDenNo.Text = .URI_DEN_NO
@@ -339,7 +339,7 @@ Partial Public Class PurchaseHistoryForm
                 End If
 
                 '伝票日付
-                If m_Sirsk.SIME_TYPE = BusinessDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     Dim dtDate As DateTime
 
                     '日付形式文字列を DateTime に変換
@@ -353,7 +353,7 @@ Partial Public Class PurchaseHistoryForm
                 End If
 
                 '締日
-                If m_Sirsk.SIME_TYPE = BusinessDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     Dim dtDate As DateTime
 
                     '日付形式文字列を DateTime に変換
@@ -406,9 +406,9 @@ Partial Public Class PurchaseHistoryForm
 
                 '掛現前区分FLG
                 Select Case .GENKAKE_FL
-                    Case BusinessDefinitions.genmGenKakeFl.Cash
+                    Case FKDef.genmGenKakeFl.Cash
                         radGenkakeFl_Cash.Checked = True
-                    Case BusinessDefinitions.genmGenKakeFl.Mae
+                    Case FKDef.genmGenKakeFl.Mae
                         radGenkakeFl_Mae.Checked = True
                     Case Else
                         radGenkakeFl_Kake.Checked = True
@@ -450,22 +450,22 @@ Partial Public Class PurchaseHistoryForm
 
             With m_Rireki(0)
                 '警告表示
-                lblNotice.Visible = (.LOG_FL = BusinessDefinitions.genmLogKbn.Delete)
+                lblNotice.Visible = (.LOG_FL = FKDef.genmLogKbn.Delete)
 
                 SetNumericLabelText(Me.lblInpKinSum, .KIN_Sum)
 
                 SetNumericLabelText(Me.lblZeiSum, .ZEI_Denpyo)
 
                 '消費税科目がある場合
-                If .TAX_PROC_FL = BusinessDefinitions.genmTaxProcFl.DenSoto _
-                OrElse .TAX_PROC_FL = BusinessDefinitions.genmTaxProcFl.DenMeisaiSoto Then
+                If .TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto _
+                OrElse .TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
                     '合計（外税）
                     With Me.lblZeiSum_Title
                         .Text = "外税計"
                         .Visible = True
                     End With
                     Me.lblZeiSum.Visible = True
-                ElseIf .TAX_PROC_FL = BusinessDefinitions.genmTaxProcFl.DenUti Then
+                ElseIf .TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                     '合計（内税）
                     With Me.lblZeiSum_Title
                         .Text = "内税計"

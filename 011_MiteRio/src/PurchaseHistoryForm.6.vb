@@ -2,7 +2,7 @@ Imports System.Text
 
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "仕入履歴データの読み込み"
@@ -21,7 +21,7 @@ Partial Public Class PurchaseHistoryForm
         ' Returns 0 when done, 15 when the header query reports no match (PO_ErrMsg stays empty),
         ' and -255 on a failed query or exception (with PO_ErrMsg set).
         Dim L_L_sSql As New StringBuilder
-        Dim L_L_File As CommonDefinitions.Com01Err       'DB読込時のエラー
+        Dim L_L_File As Com01Def.Com01Err       'DB読込時のエラー
         Dim L_L_Sel As DataSet = Nothing
         Dim L_S_OneHd As New PurchaseHeader
 
@@ -64,10 +64,10 @@ Partial Public Class PurchaseHistoryForm
             '------------------------------------
             '   該当なしの場合
             '------------------------------------
-            If L_L_File = CommonDefinitions.Com01Err.Inv Then
+            If L_L_File = Com01Def.Com01Err.Inv Then
                 ' No message is set for this code. It is the only non-zero result without one.
                 Return 15
-            ElseIf L_L_File <> CommonDefinitions.Com01Err.OK Then
+            ElseIf L_L_File <> Com01Def.Com01Err.OK Then
                 PO_ErrMsg = "仕入履歴データヘッダの読み込みに失敗しました。"
                 ' Exit Try runs the Finally and then falls through to the -255 return below,
                 ' keeping the message set here.
@@ -124,7 +124,7 @@ Partial Public Class PurchaseHistoryForm
         ' Fills Details and the slip sums of P_OneHd in place, which is why it is passed ByRef.
         ' Returns 0, 15 on no match, or -255 with PO_ErrMsg set.
         Dim L_L_sSql As New StringBuilder
-        Dim L_L_File As CommonDefinitions.Com01Err       'DB読込時のエラー
+        Dim L_L_File As Com01Def.Com01Err       'DB読込時のエラー
         Dim L_L_Sel As DataSet = Nothing
         Dim L_S_OneBd As New DetailEntry
 
@@ -187,12 +187,12 @@ Partial Public Class PurchaseHistoryForm
             '------------------------------------
             '   該当なしの場合
             '------------------------------------
-            If L_L_File = CommonDefinitions.Com01Err.Inv Then
+            If L_L_File = Com01Def.Com01Err.Inv Then
                 ' This returns before the totals are set, so GokeiKin stays as loaded from the
                 ' header. Callers test only for a negative result, so the header is still added
                 ' with no details.
                 Return 15
-            ElseIf L_L_File <> CommonDefinitions.Com01Err.OK Then
+            ElseIf L_L_File <> Com01Def.Com01Err.OK Then
                 PO_ErrMsg = "仕入履歴データボディの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -232,7 +232,7 @@ Partial Public Class PurchaseHistoryForm
             If P_OneHd.DEN_NO <> 999999999 Then
                 ' For bulk slips, whatever TAX_PROC_FL holds has no effect on GokeiKin.
                 Select Case P_OneHd.TAX_PROC_FL
-                    Case BusinessDefinitions.genmTaxProcFl.DenSoto, BusinessDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                         P_OneHd.GokeiKin = P_OneHd.KIN_Sum + P_OneHd.ZEI_Denpyo
                     Case Else
                         P_OneHd.GokeiKin = P_OneHd.KIN_Sum
@@ -271,7 +271,7 @@ Partial Public Class PurchaseHistoryForm
         ' Reads the current slip and its lines, adding one entry to m_Rireki. The return codes are
         ' the same as for the log reader.
         Dim L_L_sSql As New StringBuilder
-        Dim L_L_File As CommonDefinitions.Com01Err       'DB読込時のエラー
+        Dim L_L_File As Com01Def.Com01Err       'DB読込時のエラー
         Dim L_L_Sel As DataSet = Nothing
         Dim L_S_OneHd As New PurchaseHeader
 
@@ -313,9 +313,9 @@ Partial Public Class PurchaseHistoryForm
             '------------------------------------
             '   該当なしの場合
             '------------------------------------
-            If L_L_File = CommonDefinitions.Com01Err.Inv Then
+            If L_L_File = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf L_L_File <> CommonDefinitions.Com01Err.OK Then
+            ElseIf L_L_File <> Com01Def.Com01Err.OK Then
                 PO_ErrMsg = "仕入データヘッダの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -360,7 +360,7 @@ Partial Public Class PurchaseHistoryForm
     '------------------------------------------------------------------------------------
     Private Function Read_D32_SIR_BD(ByRef P_OneHd As PurchaseHeader, ByRef PO_ErrMsg As String) As Integer
         Dim L_L_sSql As New StringBuilder
-        Dim L_L_File As CommonDefinitions.Com01Err       'DB読込時のエラー
+        Dim L_L_File As Com01Def.Com01Err       'DB読込時のエラー
         Dim L_L_Sel As DataSet = Nothing
         Dim L_S_OneBd As New DetailEntry
 
@@ -415,9 +415,9 @@ Partial Public Class PurchaseHistoryForm
             '------------------------------------
             '   該当なしの場合
             '------------------------------------
-            If L_L_File = CommonDefinitions.Com01Err.Inv Then
+            If L_L_File = Com01Def.Com01Err.Inv Then
                 Return 15
-            ElseIf L_L_File <> CommonDefinitions.Com01Err.OK Then
+            ElseIf L_L_File <> Com01Def.Com01Err.OK Then
                 PO_ErrMsg = "仕入データボディの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -456,7 +456,7 @@ Partial Public Class PurchaseHistoryForm
                 ' The same rule as in the log reader applies: tax is added to the line total only
                 ' when tax is taken outside the price, on the slip or per line.
                 Select Case P_OneHd.TAX_PROC_FL
-                    Case BusinessDefinitions.genmTaxProcFl.DenSoto, BusinessDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                         P_OneHd.GokeiKin = P_OneHd.KIN_Sum + P_OneHd.ZEI_Denpyo
                     Case Else
                         P_OneHd.GokeiKin = P_OneHd.KIN_Sum

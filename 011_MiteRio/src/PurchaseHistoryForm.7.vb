@@ -8,7 +8,7 @@ Imports System.Data.SqlClient
 Imports BusinessDefinitions
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "メソッド定義"
 

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Shows PI_Value in PI_Label. Negative numbers turn red. Non-numeric values leave the label
@@ -32,7 +32,7 @@ Partial Public Class PurchaseHistoryForm
                     Case lblGokeiGaika.Name
                         ' The currency comes from m_Rireki(m_nRirekiPos), so the position must be
                         ' valid even though only PI_Value is formatted.
-                        nTukaPos = CurrencyModule.FK25_GetTukaIdx(_tukaList, m_Rireki(m_nRirekiPos).TUKA_CD)
+                        nTukaPos = MDL_FK25.FK25_GetTukaIdx(_tukaList, m_Rireki(m_nRirekiPos).TUKA_CD)
                         If _tukaList(nTukaPos).KIN_KETA = 0 Then
                             .Text = Format(CDec(PI_Value), "#,##0")
                         Else
@@ -53,15 +53,15 @@ Partial Public Class PurchaseHistoryForm
     ''' <summary>
     ''' Builds the label as "payment type－tax treatment" from the two flags.
     ''' </summary>
-    Private Sub SetZeiKbnText(ByVal PI_GenkakeFl As BusinessDefinitions.genmGenKakeFl, ByVal PI_TaxProcFl As BusinessDefinitions.genmTaxProcFl)
+    Private Sub SetZeiKbnText(ByVal PI_GenkakeFl As FKDef.genmGenKakeFl, ByVal PI_TaxProcFl As FKDef.genmTaxProcFl)
         Dim sZeiKbnNm As String = ""
 
         Select Case PI_GenkakeFl
-            Case BusinessDefinitions.genmGenKakeFl.Kake
+            Case FKDef.genmGenKakeFl.Kake
                 sZeiKbnNm = "掛仕入"
-            Case BusinessDefinitions.genmGenKakeFl.Cash
+            Case FKDef.genmGenKakeFl.Cash
                 sZeiKbnNm = "現金仕"
-            Case BusinessDefinitions.genmGenKakeFl.Mae
+            Case FKDef.genmGenKakeFl.Mae
                 sZeiKbnNm = "前払仕"
             Case Else
                 ' An unknown payment type still yields a blank part before the dash, so the tax
@@ -72,13 +72,13 @@ Partial Public Class PurchaseHistoryForm
         sZeiKbnNm = sZeiKbnNm & "－"
 
         Select Case PI_TaxProcFl
-            Case BusinessDefinitions.genmTaxProcFl.SeiqSoto
+            Case FKDef.genmTaxProcFl.SeiqSoto
                 sZeiKbnNm = sZeiKbnNm & "支払時－外税"
-            Case BusinessDefinitions.genmTaxProcFl.DenSoto
+            Case FKDef.genmTaxProcFl.DenSoto
                 sZeiKbnNm = sZeiKbnNm & "伝票毎－外税"
-            Case BusinessDefinitions.genmTaxProcFl.DenUti
+            Case FKDef.genmTaxProcFl.DenUti
                 sZeiKbnNm = sZeiKbnNm & "伝票毎－内税"
-            Case BusinessDefinitions.genmTaxProcFl.DenMeisaiSoto
+            Case FKDef.genmTaxProcFl.DenMeisaiSoto
                 sZeiKbnNm = sZeiKbnNm & "明細毎－外税"
             Case Else
                 ' Any tax flag not listed above, including an unknown value, reads as non-taxable.
@@ -184,7 +184,7 @@ Partial Public Class PurchaseHistoryForm
                     typFK05Data.Fld_0 = PI_DataLst(nIdx).DATA_NO
 
                     ' 削除
-                    If PI_DataLst(nIdx).LOG_FL = BusinessDefinitions.genmLogKbn.Delete Then
+                    If PI_DataLst(nIdx).LOG_FL = FKDef.genmLogKbn.Delete Then
                         ' A filled box marks a slip whose history ends in a delete. An empty box
                         ' marks any other log type.
                         typFK05Data.Fld_1 = "■"
@@ -201,7 +201,7 @@ Partial Public Class PurchaseHistoryForm
                     End If
 
                     ' 計上
-                    If PI_DataLst(nIdx).KEIJO_FL = BusinessDefinitions.genmKeijoFl.Sumi Then
+                    If PI_DataLst(nIdx).KEIJO_FL = FKDef.genmKeijoFl.Sumi Then
                         typFK05Data.Fld_4 = "■"
                     Else
                         typFK05Data.Fld_4 = "□"
@@ -269,15 +269,15 @@ Partial Public Class PurchaseHistoryForm
                 SetZeiKbnText(.GENKAKE_FL, .TAX_PROC_FL)  ' 現掛, 課税
                 chkKeijoFl.Checked = CBool(.KEIJO_FL)  ' 計上
                 ' 仕入伝票NO
-                If .SIR_DEN_TYPE_FL = BusinessDefinitions.genmSirDenTypeFl.ImportCost Then
+                If .SIR_DEN_TYPE_FL = FKDef.genmSirDenTypeFl.ImportCost Then
                     lblSirDenNo.Text = .SIR_DEN_NO
-                ElseIf .SIR_DEN_TYPE_FL = BusinessDefinitions.genmSirDenTypeFl.ExportCost Then
+                ElseIf .SIR_DEN_TYPE_FL = FKDef.genmSirDenTypeFl.ExportCost Then
                     lblSirDenNo.Text = .URI_DEN_NO
                 Else
                     lblSirDenNo.Text = ""
                 End If
                 ' 仕入日付
-                If m_Sirsk.SIME_TYPE = BusinessDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     ' 締日指定がある場合
                     Dim SirDt As Date = Com06.Com06_ToDate(.DEN_YMD, Com06.DATESTR_TYPE.YMD)
                     ' Invariant info keeps "/" as the date separator under any culture. The
@@ -287,7 +287,7 @@ Partial Public Class PurchaseHistoryForm
                     lblDenYmd.Text = Com06.ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 End If
                 ' 締め日付
-                If m_Sirsk.SIME_TYPE = BusinessDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     ' 締日指定がある場合
                     Dim SimeDt As Date = Com06.Com06_ToDate(Com06.Com06_99toDD(.SIME_YMD), Com06.DATESTR_TYPE.YMD)
                     lblSimeYmd.Text = SimeDt.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & SimeDt.ToString("(ddd)")
@@ -320,10 +320,10 @@ Partial Public Class PurchaseHistoryForm
                 lblShipVia.Text = .SHIP_VIA                 ' 入荷地
                 ' 現掛方法
                 Select Case .GENKAKE_FL
-                    Case BusinessDefinitions.genmGenKakeFl.Cash
+                    Case FKDef.genmGenKakeFl.Cash
                         '　現金
                         radGenkakeFl_Cash.Checked = True
-                    Case BusinessDefinitions.genmGenKakeFl.Mae
+                    Case FKDef.genmGenKakeFl.Mae
                         ' 前払
                         radGenkakeFl_Mae.Checked = True
                     ' Any value other than Cash or Mae selects the credit radio. SetZeiKbnText
@@ -371,13 +371,13 @@ Partial Public Class PurchaseHistoryForm
                 ' time and non-taxable hide both the title and the value.
                 SetNumericLabelText(lblZeiSum, .ZEI_Denpyo)       ' 外税／内税計
                 Select Case .TAX_PROC_FL
-                    Case BusinessDefinitions.genmTaxProcFl.DenSoto, BusinessDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                         With lblZeiSum_Title
                             .Text = "外税計"
                             .Visible = True
                         End With
                         lblZeiSum.Visible = True
-                    Case BusinessDefinitions.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenUti
                         With lblZeiSum_Title
                             .Text = "内税計"
                             .Visible = True
@@ -404,16 +404,16 @@ Partial Public Class PurchaseHistoryForm
             With lblLogFl
                 ' ログ区分
                 Select Case m_Rireki(m_nRirekiPos).LOG_FL
-                    Case BusinessDefinitions.genmLogKbn.Insert
+                    Case FKDef.genmLogKbn.Insert
                         .Text = "新規"
                         .ForeColor = Color.Green
-                    Case BusinessDefinitions.genmLogKbn.Update
+                    Case FKDef.genmLogKbn.Update
                         .Text = "修正後"
                         .ForeColor = Color.Blue
-                    Case BusinessDefinitions.genmLogKbn.Delete
+                    Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case BusinessDefinitions.genmLogKbn.Cur
+                    Case FKDef.genmLogKbn.Cur
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

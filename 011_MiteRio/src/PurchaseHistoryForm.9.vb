@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports SpdComm2
 
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Const C_HD_PANEL_HEIGHT As Integer = 21
 
@@ -104,7 +104,7 @@ Partial Public Class PurchaseHistoryForm
                 PO_ErrMsg = ""
                 ' If the slip's currency is not in the list, the index is negative and both
                 ' foreign-currency columns show 0 decimal places.
-                nTukaIdx = CurrencyModule.FK25_GetTukaIdx(_tukaList, PI_TukaCd)
+                nTukaIdx = MDL_FK25.FK25_GetTukaIdx(_tukaList, PI_TukaCd)
                 If nTukaIdx >= 0 Then
                     With _tukaList(nTukaIdx)
                         nCurrTanketa = .TANKA_KETA
@@ -172,7 +172,7 @@ Partial Public Class PurchaseHistoryForm
                     End With
                     ' Warehouse cells are written only when warehouse use is enabled. Otherwise
                     ' these cells are not touched here.
-                    If AppGlobals.gunyUSE_SOUKO = BusinessDefinitions.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         With .Fld(FieldId.SOUKO_CD)
                             SpdComm.SetCellValue_String(Me.spd1_Main, .Dan + nBaseSpdRow, .Retu, PI_Bd(nDataIdx).SOUKO_CD, False)
                         End With
@@ -193,7 +193,7 @@ Partial Public Class PurchaseHistoryForm
                         SpdComm.SetCellValue_String(Me.spd1_Main, .Dan + nBaseSpdRow, .Retu, PI_Bd(nDataIdx).G_TANKA_FL, False)
                     End With
                     ' Pack quantity and case count are written only when that option is enabled.
-                    If AppGlobals.gunyUSE_IRISU_CASE = BusinessDefinitions.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                         With .Fld(FieldId.IRI_SUR)
                             SpdComm.SetCellValue_Decimal(Me.spd1_Main, .Dan + nBaseSpdRow, .Retu, PI_Bd(nDataIdx).IRI_SUR, False)
                         End With
@@ -265,11 +265,11 @@ Partial Public Class PurchaseHistoryForm
                         ' Any trade-cost value other than the three known ones shows an empty
                         ' cell.
                         Select Case PI_Bd(nDataIdx).TRADE_COST_FL
-                            Case BusinessDefinitions.genmTradeCostFl.Kanzei
+                            Case FKDef.genmTradeCostFl.Kanzei
                                 SpdComm.SetCellValue_String(Me.spd1_Main, .Dan + nBaseSpdRow, .Retu, "関税", False)
-                            Case BusinessDefinitions.genmTradeCostFl.Syokeihi
+                            Case FKDef.genmTradeCostFl.Syokeihi
                                 SpdComm.SetCellValue_String(Me.spd1_Main, .Dan + nBaseSpdRow, .Retu, "諸経費", False)
-                            Case BusinessDefinitions.genmTradeCostFl.Sonota
+                            Case FKDef.genmTradeCostFl.Sonota
                                 SpdComm.SetCellValue_String(Me.spd1_Main, .Dan + nBaseSpdRow, .Retu, "その他", False)
                             Case Else
                                 SpdComm.SetCellValue_String(Me.spd1_Main, .Dan + nBaseSpdRow, .Retu, "", False)

@@ -1,5 +1,5 @@
 Partial Public Class PurchaseHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''// 明細 //
     Private Structure DetailEntry
@@ -47,7 +47,7 @@ Partial Public Class PurchaseHistoryForm
         ''' Enum fields start at the value zero in a new instance, whether or not the enum names a
         ''' member with that value.
         ''' </summary>
-        Public TRADE_COST_FL As BusinessDefinitions.genmTradeCostFl
+        Public TRADE_COST_FL As FKDef.genmTradeCostFl
         Public Hin_JUR_TANI_NM As String
     End Structure
 
@@ -71,8 +71,8 @@ Partial Public Class PurchaseHistoryForm
         Public SIRSK_NM1 As String
         Public SIRSK_NM2 As String
         Public GOTANTOU As String
-        Public GENKAKE_FL As BusinessDefinitions.genmGenKakeFl
-        Public TAX_PROC_FL As BusinessDefinitions.genmTaxProcFl
+        Public GENKAKE_FL As FKDef.genmGenKakeFl
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl
         Public TAN_CD As String
         Public TAN_RM As String
         Public BUKA_CD As String
@@ -90,14 +90,14 @@ Partial Public Class PurchaseHistoryForm
         Public TELNO As String
         Public FAXNO As String
         Public SIME_YMD As String
-        Public KEIJO_FL As BusinessDefinitions.genmKeijoFl
+        Public KEIJO_FL As FKDef.genmKeijoFl
         Public TEKI_CD As String
         Public TEKI_NM1 As String
         Public TEKI_NM2 As String
         Public TUKA_CD As String
         Public RATE As Decimal
         Public SHIP_VIA As String
-        Public SIR_DEN_TYPE_FL As BusinessDefinitions.genmSirDenTypeFl
+        Public SIR_DEN_TYPE_FL As FKDef.genmSirDenTypeFl
         Public SIR_DATA_NO As Integer
         Public SIR_DEN_NO As Integer
         Public URI_DATA_NO As Integer
@@ -106,10 +106,10 @@ Partial Public Class PurchaseHistoryForm
         Public MEMO As String
         Public FILE_PATH As String
         Public DEN_FL As Integer
-        Public TENSO_FL As BusinessDefinitions.genmTensoFl
+        Public TENSO_FL As FKDef.genmTensoFl
         Public SIH_FL As Integer
         Public IMPORT_FL As Integer
-        Public LOG_FL As BusinessDefinitions.genmLogKbn
+        Public LOG_FL As FKDef.genmLogKbn
         Public MNT_PG_ID As String
         Public MNT_PC_NM As String
         Public MNT_YMD As String

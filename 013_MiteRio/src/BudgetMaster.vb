@@ -1,6 +1,6 @@
 Public Class BudgetMaster
     Public Const C_CLASS_NAME As String = "CLS_M91_Ysn"
-    Public _database As DatabaseAccess          '基底クラス
+    Public _database As Com01          '基底クラス
     Public m_Joken As gtypSearch
 
     '売上粗利フラグ
@@ -20,7 +20,7 @@ Public Class BudgetMaster
         Product
     End Enum
 
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then
             Throw New Exception("CLS_M91_Ysn初期化エラー  PI_Com01がNothingです")
         End If
@@ -107,7 +107,7 @@ Public Class BudgetMaster
     ''' PO_DataList, 15 when no row matched, and -255 with PO_ErrMsg on failure.
     ''' </summary>
     Public Function GetYsn(ByRef PO_DataList As List(Of BudgetRecord), ByRef PO_ErrMsg As String) As Integer
-        Dim RtnCd As DatabaseDefinitions.Com01Err
+        Dim RtnCd As Com01Def.Com01Err
         Dim strSQL As String
         Dim DS As DataSet = Nothing
         Dim Work_Struct As New BudgetRecord
@@ -139,10 +139,10 @@ Public Class BudgetMaster
 
             DS = New DataSet
             RtnCd = _database.ExecuteAdapter(strSQL, DS, "")
-            If RtnCd < DatabaseDefinitions.Com01Err.Ok Then
+            If RtnCd < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "予算マスタの読み込みに失敗しました。"
                 Exit Function
-            ElseIf RtnCd = DatabaseDefinitions.Com01Err.Inv Then
+            ElseIf RtnCd = Com01Def.Com01Err.Inv Then
                 GetYsn = 15
                 DS.Dispose()
                 DS = Nothing
@@ -227,7 +227,7 @@ Public Class BudgetMaster
     ''' overload.
     ''' </summary>
     Public Function GetYsn(ByRef PI_Taisyo As enmYsnType, ByRef PI_SetlYmd As String, ByRef PI_CdFr As String, ByRef PI_CdTo As String, ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
-        Dim RtnCd As DatabaseDefinitions.Com01Err
+        Dim RtnCd As Com01Def.Com01Err
         Dim strSQL As String
 
         Try
@@ -251,10 +251,10 @@ Public Class BudgetMaster
                     strSQL = FncMakeSqlRead_Hin()
             End Select
             RtnCd = _database.ExecuteAdapter(strSQL, PO_Ds, PI_TableNm)
-            If RtnCd < DatabaseDefinitions.Com01Err.Ok Then
+            If RtnCd < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "予算マスタの読み込みに失敗しました。"
                 Exit Function
-            ElseIf RtnCd = DatabaseDefinitions.Com01Err.Inv Then
+            ElseIf RtnCd = Com01Def.Com01Err.Inv Then
                 GetYsn = 15
                 Exit Function
             End If
@@ -533,7 +533,7 @@ Public Class BudgetMaster
         ' Adds one budget row. With PI_CanCommit True it runs in its own transaction; with
         ' False the caller controls the transaction. Returns 0, -100 on a duplicate key, -115
         ' on a lock, and -255 otherwise.
-        Dim RtnCd As DatabaseDefinitions.Com01Err
+        Dim RtnCd As Com01Def.Com01Err
         Dim InTrans As Boolean = False
         Dim sb As New System.Text.StringBuilder
 
@@ -618,7 +618,7 @@ Public Class BudgetMaster
             '*** トランザクション開始 ***
             If PI_CanCommit = True Then
                 RtnCd = _database.BeginTrans
-                If RtnCd <> DatabaseDefinitions.Com01Err.Ok Then
+                If RtnCd <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -629,7 +629,7 @@ Public Class BudgetMaster
             RtnCd = _database.RunSql(sb.ToString, 0)
             ' FncLockMyRec also returns -100 for a counter mismatch, so callers get -100 for
             ' both concurrent-insert and concurrent-update conflicts.
-            If RtnCd = DatabaseDefinitions.Com01Err.PrKeyErr Then
+            If RtnCd = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = _
                  "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg &= _
@@ -637,14 +637,14 @@ Public Class BudgetMaster
                  "コード[" & PI_AddStruct.Code & "])"
                 FncInsert = -100
                 Exit Function
-            ElseIf RtnCd = DatabaseDefinitions.Com01Err.LockErr Then
+            ElseIf RtnCd = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg &= _
                 "(予算マスタ　決算年月日[" & PI_AddStruct.SETL_YMD & "]、" & _
                  "コード[" & PI_AddStruct.Code & "])"
                 FncInsert = -115
                 Exit Function
-            ElseIf RtnCd <> DatabaseDefinitions.Com01Err.Ok Then
+            ElseIf RtnCd <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "予算マスタの追加に失敗しました。"
                 PO_ErrMsg &= _
                 "(予算マスタ　決算年月日[" & PI_AddStruct.SETL_YMD & "]、" & _
@@ -688,7 +688,7 @@ Public Class BudgetMaster
                               ByRef PI_CanCommit As Boolean, _
                               ByRef PO_ErrMsg As String) As Integer
         Dim rtn As Integer
-        Dim RtnCd As DatabaseDefinitions.Com01Err
+        Dim RtnCd As Com01Def.Com01Err
         Dim InTrans As Boolean = False
         Dim sb As New System.Text.StringBuilder
         Dim NoticeCount As Integer
@@ -761,7 +761,7 @@ Public Class BudgetMaster
                 '*** トランザクション開始 ***
                 If PI_CanCommit = True Then
                     RtnCd = _database.BeginTrans
-                    If RtnCd <> DatabaseDefinitions.Com01Err.Ok Then
+                    If RtnCd <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "トランザクションの開始に失敗しました。"
                         Exit Function
                     End If
@@ -769,14 +769,14 @@ Public Class BudgetMaster
                 End If
                 '*** DB書き込み ***
                 RtnCd = _database.RunSql(sb.ToString, NoticeCount)
-                If RtnCd = DatabaseDefinitions.Com01Err.LockErr Then
+                If RtnCd = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg &= _
                         "(予算マスタ　決算年月日[" & PI_UpdStruct.SETL_YMD & "]、" & _
                         "コード[" & PI_UpdStruct.Code & "]、売上/粗利[" & PI_UpdStruct.URI_ARA_FL & "])"
                     FncUpdate = -115
                     Exit Function
-                ElseIf RtnCd <> DatabaseDefinitions.Com01Err.Ok Then
+                ElseIf RtnCd <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "予算マスタの更新に失敗しました。"
                     PO_ErrMsg &= _
                         "(予算マスタ　決算年月日[" & PI_UpdStruct.SETL_YMD & "]、" & _
@@ -825,7 +825,7 @@ Public Class BudgetMaster
                                  Optional ByVal PI_OldCnter As Integer = -1) As Integer
         ' Returns 0 when the row is locked and its CNTER matches, -150 when no row exists,
         ' -100 when CNTER has changed, and -255 on a lock or other failure.
-        Dim RtnCd As DatabaseDefinitions.Com01Err
+        Dim RtnCd As Com01Def.Com01Err
         Dim sb As New System.Text.StringBuilder
         Dim DS As DataSet = Nothing
 
@@ -865,20 +865,20 @@ Public Class BudgetMaster
             '*** ロックＳＥＬＥＣＴ実行 ***
             DS = New DataSet
             RtnCd = _database.ExecuteAdapter(sb.ToString, DS, "")
-            If RtnCd = DatabaseDefinitions.Com01Err.LockErr Then
+            If RtnCd = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため更新できません。"
                 PO_ErrMsg &= _
                  "(予算マスタ　決算年月日[" & PI_Struct.SETL_YMD & "]、" & _
                   "コード[" & PI_Struct.Code & "]、売上/粗利コード[" & PI_Struct.URI_ARA_FL & "])"
                 Exit Function
-            ElseIf RtnCd = DatabaseDefinitions.Com01Err.Inv Then
+            ElseIf RtnCd = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "他の端末により削除されています。"
                 PO_ErrMsg &= _
                  "(予算マスタ　決算年月日[" & PI_Struct.SETL_YMD & "]、" & _
                   "コード[" & PI_Struct.Code & "]、売上/粗利コード[" & PI_Struct.URI_ARA_FL & "])"
                 FncLockMyRec = -150
                 Exit Function
-            ElseIf RtnCd <> DatabaseDefinitions.Com01Err.Ok Then
+            ElseIf RtnCd <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "ロックに失敗しました。"
                 PO_ErrMsg &= _
                  "(予算マスタ　決算年月日[" & PI_Struct.SETL_YMD & "]、" & _

@@ -1,5 +1,5 @@
 Partial Class BudgetRegistrationForm
-    Inherits ReportFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents pnlItiran As System.Windows.Forms.Panel
     Friend WithEvents spdMaster As FarPoint.Win.Spread.FpSpread

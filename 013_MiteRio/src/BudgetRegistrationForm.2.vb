@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports GrapeCity.Win.Editors
 
 Partial Public Class BudgetRegistrationForm
-    Inherits ReportFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     ''' <summary>

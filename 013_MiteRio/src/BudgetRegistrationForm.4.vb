@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Partial Public Class BudgetRegistrationForm
-    Inherits ReportFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
     ''' <summary>EXCELテンプレート名</summary>
@@ -40,8 +40,8 @@ Partial Public Class BudgetRegistrationForm
 
             ' Checked before the progress form is opened. Exit Sub still runs the Finally block,
             ' which shows the missing-file message.
-            If Com05.Com05_CheckFileExist(CompanyInfo.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                strErrMsg = "デザインファイルがありません" & Chr(&HD) & Chr(&HA) & "(" & CompanyInfo.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+                strErrMsg = "デザインファイルがありません" & Chr(&HD) & Chr(&HA) & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
@@ -80,7 +80,7 @@ Partial Public Class BudgetRegistrationForm
 
             ss = ss & ", 事業所名: " & Me.cboJigyo.Text
 
-            CompanyInfo.FK01_WriteOpeLog("印刷", ss)
+            FK01.FK01_WriteOpeLog("印刷", ss)
 
             ' Start row 7 is the first detail row on every sheet. The page-row and template-row
             ' numbers must match the layout of each sheet in the template file.
@@ -115,7 +115,7 @@ Partial Public Class BudgetRegistrationForm
                 ' Closes the progress form only on paths where PrintData did not already close it
                 ' and set it to Nothing.
                 If MDL_M91_Main.m_frmSyori IsNot Nothing Then
-                    CompanyInfo.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     MDL_M91_Main.m_frmSyori.Close()
                     MDL_M91_Main.m_frmSyori = Nothing
                 End If
@@ -296,7 +296,7 @@ Partial Public Class BudgetRegistrationForm
                         typDate.CNTER = -1
 
                         '操作ログ書込み
-                        CompanyInfo.FK01_WriteOpeLog("登録", ss & ", 得意先コード: " & .Cells(intRow, 1).Text)
+                        FK01.FK01_WriteOpeLog("登録", ss & ", 得意先コード: " & .Cells(intRow, 1).Text)
 
                         lst処理データ.Add(typDate)
 
@@ -481,7 +481,7 @@ Partial Public Class BudgetRegistrationForm
             ' the top screen. Success clears the grid and returns the screen to Init mode.
             If CInt(e.Result) = -255 Then
                 'TOPへ
-                CompanyInfo.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
             Else
                 '一覧初期化
                 spdMaster.ActiveSheet.RowCount = 0
@@ -650,7 +650,7 @@ Partial Public Class BudgetRegistrationForm
                 '出力開始データ件数は工場分類＋製番マスタ件数
                 MDL_M91_Main.m_frmSyori.SetBarValue(m_ysnData.Count, 0, 0)
 
-                .FileName = CompanyInfo.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Preview, "予算登録")
                 .Report.File()
 
@@ -665,8 +665,8 @@ Partial Public Class BudgetRegistrationForm
                     .Cell("**売上/粗利", 0, 0).Value = "(粗利)"
                 End If
 
-                .Cell("**会社コード", 0, 0).Value = CompanyInfo.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = CompanyInfo.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**決算年月日", 0, 0).Value = Me.cboSetlYmd.SelectedItem.Text
 
                 '事業所が ある場合 start
@@ -676,7 +676,7 @@ Partial Public Class BudgetRegistrationForm
 
                 '事業所が ある場合 end
 
-                .Cell("**規格・型番名称", 0, 0).Value = CompanyInfo.gstrKIKAKU_TITLE
+                .Cell("**規格・型番名称", 0, 0).Value = FK01.gstrKIKAKU_TITLE
                 .Cell("**作成日", 0, 0).Value = Format(Now, "yyyy/MM/dd") & "作成"
 
                 '月度
@@ -815,7 +815,7 @@ Partial Public Class BudgetRegistrationForm
 
                 ' The progress form is closed and set to Nothing before the modal preview, so it
                 ' does not stay open behind it and SubF10Syori's Finally skips it.
-                CompanyInfo.FK01_FncToTopGamen(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg)
                 MDL_M91_Main.m_frmSyori.Close()
                 MDL_M91_Main.m_frmSyori = Nothing
 
@@ -828,7 +828,7 @@ Partial Public Class BudgetRegistrationForm
                     strPageNm = C_XLS_SHEET_NM_TAN
                 End If
 
-                Dim frmP As New FRM_COM01_Preview(strPageNm, CompanyInfo.gstrMyTmpDirNm & "\予算登録", "")
+                Dim frmP As New FRM_COM01_Preview(strPageNm, FK01.gstrMyTmpDirNm & "\予算登録", "")
                 frmP.SetDocument(XlsxReport1.GetDocument("予算登録"))
                 frmP.ShowDialog(Me)
                 frmP.Dispose()

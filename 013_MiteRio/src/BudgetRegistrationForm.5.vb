@@ -1,5 +1,5 @@
 Partial Public Class BudgetRegistrationForm
-    Inherits ReportFormBase
+    Inherits FRM_COM01_001
 
 #Region "メンバー"
 

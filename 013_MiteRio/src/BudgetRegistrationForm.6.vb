@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class BudgetRegistrationForm
-    Inherits ReportFormBase
+    Inherits FRM_COM01_001
 
 #Region "システム列挙定数(Enum)"
     Private Enum MyMode

@@ -1,5 +1,5 @@
 Partial Class BudgetRegistrationForm
-    Inherits ReportFormBase
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''Windows フォーム デザイナーのサポートに必要なメソッドです。

@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class BudgetRegistrationForm
-    Inherits ReportFormBase
+    Inherits FRM_COM01_001
 
     Private Const C_STYLENAME_TEXT_CENTER = "styTextCenter"
 
@@ -56,7 +56,7 @@ Partial Public Class BudgetRegistrationForm
 
             m_curEditor = Nothing
 
-            m_ExcelTemplateNm = "FkHb_ListFmt" & CompanyInfo.gstrPgID & "_" & CompanyInfo.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             '背面配置
             Me.pnl1.SendToBack()        '最背面
@@ -73,15 +73,15 @@ Partial Public Class BudgetRegistrationForm
             ' stops setup before the budget master and fiscal-year data are loaded.
             If Me.SetSpdDefine() <> 0 Then Exit Sub
 
-            MDL_M91_Main.m_clsYsn = New BudgetMaster(CompanyInfo.gcnnMain)
+            MDL_M91_Main.m_clsYsn = New BudgetMaster(FK01.gcnnMain)
             Me.m_ysnData = New List(Of BudgetMaster.BudgetRecord)
 
-            MDL_M91_Main.m_kengenUpd = CompanyInfo.FK01_Kengen_CanExecute(-1)
-            MDL_M91_Main.m_kengenHyj = CompanyInfo.FK01_Kengen_CanSyokai(-1)
+            MDL_M91_Main.m_kengenUpd = FK01.FK01_Kengen_CanExecute(-1)
+            MDL_M91_Main.m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
 
             m_dsHanbNdo = New DataSet()
 
-            If CompanyInfo.FK01_GetHanbInfoAll(Me.m_dsHanbNdo, strErrMsg) < 0 Then
+            If FK01.FK01_GetHanbInfoAll(Me.m_dsHanbNdo, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -141,7 +141,7 @@ Partial Public Class BudgetRegistrationForm
         Try
             ' If this fails, the method exits before SubChangeMode. The form stays as the
             ' constructor left it.
-            If CompanyInfo.FK01_UpdateActivePG(CompanyInfo.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -155,7 +155,7 @@ Partial Public Class BudgetRegistrationForm
             Dim myParam As String
             Dim iErr As Integer
 
-            iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) 'FormのWindowState
+            iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) 'FormのWindowState
             myParam = strBuf
             ' A stored Maximized state restores only the state. Minimized restores nothing, so any
             ' size and position saved while minimized are never applied. Only other states reload
@@ -167,19 +167,19 @@ Partial Public Class BudgetRegistrationForm
 
                 ElseIf (myParam = CStr(FormWindowState.Minimized)) Then
                 Else
-                    iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) '画面の幅
+                    iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) '画面の幅
                     myParam = strBuf
                     If iErr = 0 And (myParam <> "") Then Me.Width = CInt(myParam)
                     '高さ
-                    iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) '画面の高さ
+                    iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) '画面の高さ
                     myParam = strBuf
                     If iErr = 0 And (myParam <> "") Then Me.Height = CInt(myParam)
                     '上位置
-                    iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) '画面の位置
+                    iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) '画面の位置
                     myParam = strBuf
                     If iErr = 0 And (myParam <> "") Then Me.Top = CInt(myParam)
                     '左位置
-                    iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) '画面の位置
+                    iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) '画面の位置
                     myParam = strBuf
                     If iErr = 0 And (myParam <> "") Then Me.Left = CInt(myParam)
                 End If
@@ -187,7 +187,7 @@ Partial Public Class BudgetRegistrationForm
 
             ' Any value other than "Hin" or "Tanto", including empty and the saved "Toksk",
             ' selects customer. If the read fails, the constructor's customer default stays.
-            iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "Taisyo", strBuf) '得意先,担当者,商品の選択
+            iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Taisyo", strBuf) '得意先,担当者,商品の選択
             If iErr = 0 Then
                 If strBuf = "Hin" Then
                     Me.radYosanHin.Checked = True
@@ -199,7 +199,7 @@ Partial Public Class BudgetRegistrationForm
             End If
 
             '表示 売上・粗利
-            iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "HyojiUriAra", strBuf)  '表示 売上・粗利
+            iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "HyojiUriAra", strBuf)  '表示 売上・粗利
             myParam = strBuf
             ' "1" means gross profit. Any other value, or no value, means sales.
             If iErr = 0 And (myParam <> "") Then
@@ -213,7 +213,7 @@ Partial Public Class BudgetRegistrationForm
             End If
 
             'すべて0以外を表示
-            iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "NotAllZero", strBuf)  'すべて0以外を表示
+            iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "NotAllZero", strBuf)  'すべて0以外を表示
             myParam = strBuf
             ' A missing key unchecks this box, even though the constructor checks it by default.
             If iErr = 0 And (myParam <> "") Then
@@ -227,7 +227,7 @@ Partial Public Class BudgetRegistrationForm
             End If
 
             '有効オンだけを表示
-            iErr = Com05.Com05_IniGet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "SiyoOn", strBuf)
+            iErr = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SiyoOn", strBuf)
             myParam = strBuf
             ' Any value except "0" checks the box, and a missing key also checks it.
             If iErr = 0 And (myParam <> "") Then
@@ -277,43 +277,43 @@ Partial Public Class BudgetRegistrationForm
             End If
         End If
 
-        CompanyInfo.FK01_WriteOpeLog("終了", "")    'ログ書込み
+        FK01.FK01_WriteOpeLog("終了", "")    'ログ書込み
 
         '画面のサイズと位置をiniに記録
-        Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-        Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CInt(Me.Width))
-        Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CInt(Me.Height))
-        Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenTop", CInt(Me.Top))
-        Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CInt(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CInt(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CInt(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CInt(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CInt(Me.Left))
 
         ' These values are the ones Load tests for. "Toksk" falls through to customer there.
         If Me.radYosanHin.Checked Then
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "Taisyo", "Hin")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Taisyo", "Hin")
         ElseIf Me.radYosanTanto.Checked Then
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "Taisyo", "Tanto")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Taisyo", "Tanto")
         Else
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "Taisyo", "Toksk")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Taisyo", "Toksk")
         End If
 
         ' "0" is sales and "1" is gross profit, matching the test in Load.
         If Me.radUri.Checked Then
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "HyojiUriAra", "0")            '表示　売上・粗利
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "HyojiUriAra", "0")            '表示　売上・粗利
         Else
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "HyojiUriYsn", "1")
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "HyojiUriAra", "1")            '表示　売上・粗利
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "HyojiUriYsn", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "HyojiUriAra", "1")            '表示　売上・粗利
         End If
 
 
         If Me.chkJogaiAllZero.Checked Then
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "NotAllZero", "1")            'すべて0以外を取得
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "NotAllZero", "1")            'すべて0以外を取得
         Else
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "NotAllZero", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "NotAllZero", "0")
         End If
 
         If Me.chkSiyoOn.Checked Then
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "SiyoOn", "1")    '有効ONだけ表示
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SiyoOn", "1")    '有効ONだけ表示
         Else
-            Call Com05.Com05_IniSet(CompanyInfo.gstrMyPgIniFullPath, Me.Name, "SiyoOn", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SiyoOn", "0")
         End If
 
     End Sub

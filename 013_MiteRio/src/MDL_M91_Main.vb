@@ -60,12 +60,12 @@ Module MDL_M91_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             'ﾌﾟﾛｸﾞﾗﾑID設定
-            CompanyInfo.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
             '初期処理実行
-            If CompanyInfo.FK01_Initialize(True, strErrMsg) <> 0 Then Exit Sub
+            If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then Exit Sub
 
             '起動ログ
-            CompanyInfo.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             'メインForm
             Dim frmMain As New BudgetRegistrationForm
@@ -78,7 +78,7 @@ Module MDL_M91_Main
             End If
 
             '終了処理実行
-            CompanyInfo.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
 

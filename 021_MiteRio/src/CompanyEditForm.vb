@@ -1,6 +1,6 @@
 Public Class CompanyEditForm
 
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     'メンバ変数宣言
     Dim MC_RIREKI_SU As Integer = 5
@@ -259,54 +259,54 @@ Public Class CompanyEditForm
                 Case MyMode.InitErr
                     pnl1.Visible = False
                     'ボタン行の設定
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)      '更新
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)      '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)      '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)      '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)      '更新
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)      '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)      '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)      '-
 
                 Case MyMode.Init
                     'ボタン行の設定
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)      '更新
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)      '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)      '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)      '更新
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)      '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)      '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)     '-
 
                 Case MyMode.KobetuAdd
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)      '更新
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)      '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)      '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)      '更新
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)      '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)      '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)     '-
 
                 Case MyMode.KobetuEdit
                     ' In edit mode, update is allowed only with execute rights from
                     ' FK01_Kengen_CanExecute.
                     If m_kengenExec = True Then
-                        Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)     '更新
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)     '更新
                     Else
-                        Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
                     End If
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)     '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)     '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
-                    Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)      '取消
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)      '削除
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)     '-
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)     '-
 
                 ' F5 is enabled only when it is off and the user has execute rights; the other
                 ' buttons keep their current state.
                 Case MyMode.KobetuEditChanged
                     '個別修正の変更後
                     If btnF5.Enabled = False AndAlso m_kengenExec Then
-                        Call SyoriBtnChg(BaseEntryForm.SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)     '更新
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)     '更新
 
                     End If
                 Case Else

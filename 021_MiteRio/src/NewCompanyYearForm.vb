@@ -75,7 +75,7 @@ Public Class NewCompanyYearForm
     Private Sub NewCompanyYearForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) _
         Handles Me.KeyDown
         ' While a drop-down is open, Esc and F5 are left to the drop-down.
-        If ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode
@@ -102,7 +102,7 @@ Public Class NewCompanyYearForm
     ''' <remarks></remarks>
     Private Sub txtCtl_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) _
         Handles txtSetlYmd.KeyDown
-        If ControlHelper.GetCustomControlIsDroppedDown(sender) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Sub
 
         Select Case e.KeyCode
             Case Keys.Enter

@@ -84,7 +84,7 @@ Public Class SalesYearForm
             '   位置・サイズを復元
             '-------------------------------------------------------------------------------
             '   復元する値をiniファイルから読込み
-            If IniFileUtil.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", sIniDat) = 0 And sIniDat <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", sIniDat) = 0 And sIniDat <> "" Then
                 '   復元する最大化指定の読込み
                 If sIniDat = CStr(FormWindowState.Maximized) Then
                     '   最大化復元
@@ -92,24 +92,24 @@ Public Class SalesYearForm
                 Else
                     '   最大化以外ではサイズ復元
                     '   Width
-                    If IniFileUtil.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sIniDat) = 0 And sIniDat <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sIniDat) = 0 And sIniDat <> "" Then
                         ' A non-numeric ini value throws here. The error is shown and the list is
                         ' not loaded.
                         Me.Width = CType(sIniDat, Integer)
                     End If
 
                     '   Height
-                    If IniFileUtil.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sIniDat) = 0 And sIniDat <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", sIniDat) = 0 And sIniDat <> "" Then
                         Me.Height = CType(sIniDat, Integer)
                     End If
 
                     '   top
-                    If IniFileUtil.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", sIniDat) = 0 And sIniDat <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", sIniDat) = 0 And sIniDat <> "" Then
                         Me.Top = CType(sIniDat, Integer)
                     End If
 
                     '   Left
-                    If IniFileUtil.Com05_IniGet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sIniDat) = 0 And sIniDat <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", sIniDat) = 0 And sIniDat <> "" Then
                         Me.Left = CType(sIniDat, Integer)
                     End If
                 End If
@@ -130,11 +130,11 @@ Public Class SalesYearForm
 
     Private Sub FRM_M02_002_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         '   位置・サイズをiniファイルに保存
-        IniFileUtil.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        IniFileUtil.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFileUtil.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFileUtil.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileUtil.Com05_IniSet(CommonFunctions.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
     End Sub
 
     Private Sub FRM_M02_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown

@@ -1,5 +1,5 @@
 Partial Class DepositTransferForm
-    Inherits ReceiptBaseForm
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''Ani_ProgressRev1 コントロール

@@ -8,7 +8,7 @@ Imports FK01
 Imports FKDef
 
 Partial Public Class DepositTransferForm
-    Inherits ReceiptBaseForm
+    Inherits FRM_COM01_001
 
     '画面共通処理用定数定義
     Private m_curRow As Integer = -1

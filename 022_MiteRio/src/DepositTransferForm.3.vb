@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.Model
 Imports System.ComponentModel
 
 Partial Public Class DepositTransferForm
-    Inherits ReceiptBaseForm
+    Inherits FRM_COM01_001
 
     '================================================
     'キー(コントロール,変数等)定数

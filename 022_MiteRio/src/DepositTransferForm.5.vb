@@ -3,7 +3,7 @@ Imports System.ComponentModel
 Imports System.Reflection
 
 Partial Public Class DepositTransferForm
-    Inherits ReceiptBaseForm
+    Inherits FRM_COM01_001
 
 #Region "メンバー定数宣言"
 #End Region

@@ -1,5 +1,5 @@
 Partial Public Class DepositTransferForm
-    Inherits ReceiptBaseForm
+    Inherits FRM_COM01_001
 
 #Region "Structures"
     Private Structure typTarget
@@ -55,7 +55,7 @@ Partial Public Class DepositTransferForm
 #End Region
 
 #Region "Constants"
-    Private Const C_SEQSUI_EXENAME As String = "SeldaFen_LU14.exe"
+    Private Const C_SEQSUI_EXENAME As String = "FkHb_LU14.exe"
 
 #End Region
 
@@ -708,7 +708,7 @@ Partial Public Class DepositTransferForm
                 ds = New DataSet
                 ComErr = gcnnMain.ExecuteAdapter(Sql, ds, "")
 
-                If ComErr <> Com01Def.Com01Err.Suc Then
+                If ComErr <> Com01Def.Com01Err.Ok Then
                     ' Com01Err.Inv is returned as RTN_USINGOTHERPG, so the polling loop keeps
                     ' waiting instead of stopping.
                     If (ComErr = Com01Def.Com01Err.Inv) Then

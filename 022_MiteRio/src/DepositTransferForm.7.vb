@@ -1,5 +1,5 @@
 Partial Public Class DepositTransferForm
-    Inherits ReceiptBaseForm
+    Inherits FRM_COM01_001
 
 #Region "列挙体"
     ''' <summary>

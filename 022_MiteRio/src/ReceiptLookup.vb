@@ -356,7 +356,7 @@ Public Module ReceiptLookup
             ' An Inv result returns 15 with no message; any other failure keeps -255 and sets the
             ' message.
             enmDBAccessErr = gcnnMain.ExecuteAdapter(strSql, dsResult, "")
-            If enmDBAccessErr <> Com01Def.Com01Err.Norm Then
+            If enmDBAccessErr <> Com01Def.Com01Err.Ok Then
                 If enmDBAccessErr = Com01Def.Com01Err.Inv Then
                     intReturnCode = 15
                 Else

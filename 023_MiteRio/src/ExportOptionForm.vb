@@ -12,7 +12,7 @@ Public Class ExportOptionForm
     Const C_LST_EXP_MACRO_NM As String = "gSubMst_MakeExoprt"
 
     Private m_ExcelType As Type = Nothing
-    Private m_frmSyori As ProgressForm = Nothing
+    Private m_frmSyori As FRM_COM09_001 = Nothing
 
     Private Sub FRM_C16_002_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim strErrMsg As String = ""
@@ -78,10 +78,10 @@ Public Class ExportOptionForm
 
             ' The template is checked before either path, so the text export is also refused when
             ' it is absent. Any nonzero result counts as missing.
-            If IniFileHelper.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
                 ' The file name in this message is written out apart from C_LST_FMT_FILENM, so a
                 ' rename must change both.
-                strErrMsg = "テンプレートファイルがありません" & vbCrLf & "(" & AppGlobals.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
+                strErrMsg = "テンプレートファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
                 Exit Sub
             End If
 
@@ -116,8 +116,8 @@ Public Class ExportOptionForm
 
                 ' The log entry is written before the export, so it is recorded even when the
                 ' export later fails or is cancelled.
-                AppGlobals.FK01_WriteOpeLog("エクセル", "")
-                Dim strWkTxtFileNm As String = AppGlobals.gstrMyTmpDirNm & C_WK_TXTFILE_NM
+                FK01.FK01_WriteOpeLog("エクセル", "")
+                Dim strWkTxtFileNm As String = FK01.gstrMyTmpDirNm & C_WK_TXTFILE_NM
 
                 If MakeExcelWkTxt(MDL_C16_Main.m_dtOpeLog, frmOutListSel.m_SelCol, strWkTxtFileNm, frmOutListSel.m_FileName, strErrMsg) < 0 Then
                     Exit Sub
@@ -125,13 +125,13 @@ Public Class ExportOptionForm
 
                 ' The macro gets only the format file's path. That file names the data file and
                 ' the output file, so the three must agree.
-                If Com08.COM08_RunMacro(AppGlobals.gstrXlsDirNm, C_LST_FMT_FILENM, C_LST_EXP_MACRO_NM, frmOutListSel.m_FileName, strErrMsg, New String() {strWkTxtFileNm}) <> 0 Then
+                If Com08.COM08_RunMacro(FK01.gstrXlsDirNm, C_LST_FMT_FILENM, C_LST_EXP_MACRO_NM, frmOutListSel.m_FileName, strErrMsg, New String() {strWkTxtFileNm}) <> 0 Then
                     Exit Sub
                 End If
 
             Else
 
-                AppGlobals.FK01_WriteOpeLog("テキスト", "")
+                FK01.FK01_WriteOpeLog("テキスト", "")
                 If MakeTxt(MDL_C16_Main.m_dtOpeLog, frmOutListSel.m_SelCol, frmOutListSel.m_FileName, frmOutListSel.m_ColTitle, frmOutListSel.Delimiter, frmOutListSel.m_Kakomi, strErrMsg) < 0 Then
                     Exit Sub
                 End If
@@ -262,7 +262,7 @@ Public Class ExportOptionForm
         Try
             PO_ErrMsg = ""
 
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             SetJoken()
@@ -287,7 +287,7 @@ Public Class ExportOptionForm
             Using sw As New IO.StreamWriter(PI_FmtTxtFileNm, False, System.Text.Encoding.GetEncoding("shift_jis"))
 
                 ' This path must be the same one the data file is written to below.
-                sw.WriteLine(AppGlobals.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM)
+                sw.WriteLine(FK01.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM)
                 sw.WriteLine(PI_FileNm)
                 sw.WriteLine(PI_OutList.Count)
 
@@ -314,7 +314,7 @@ Public Class ExportOptionForm
             End Using
 
             'データテキスト作成
-            Using sw As New IO.StreamWriter(AppGlobals.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM, False, System.Text.Encoding.GetEncoding("shift_jis"))
+            Using sw As New IO.StreamWriter(FK01.gstrMyTmpDirNm & C_WK_EXP_TXTFILE_NM, False, System.Text.Encoding.GetEncoding("shift_jis"))
                 Dim i As Integer, j As Integer
                 Dim strData As String
                 Dim strCol As String
@@ -410,7 +410,7 @@ Public Class ExportOptionForm
         Try
             PO_ErrMsg = ""
 
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             SetJoken()

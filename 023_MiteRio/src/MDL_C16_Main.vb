@@ -86,7 +86,7 @@ Module MDL_C16_Main
 
 #Region "共通関数"
     '印刷フォームオブジェクト
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     '前回使用したプリンタ
     Public m_iniKeyPrinterNm As String = "ZenkaiPrinterName"       'プリンタ名

@@ -194,7 +194,7 @@ Public Class MasterOutputForm
             End If
 
             ' This is the key the constructor reads to choose the default directory next time.
-            Call IniFileHelper.Com05_IniSet(gstrMyPgIniFullPath, "C16", "XlsPath", m_FileName)
+            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, "C16", "XlsPath", m_FileName)
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class OperationLogForm
-    Inherits ProcessBaseForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -213,7 +213,7 @@ Partial Class OperationLogForm
         Me.txtLogTanCd.orgNeedKeyDownSansyo = True
         Me.txtLogTanCd.orgNeedValidCheck = True
         Me.txtLogTanCd.orgNeedZaikoYou = False
-        Me.txtLogTanCd.orgSiyoFlg = SiyoKbnCodes.FK02Siyokbn.SiyoAll
+        Me.txtLogTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtLogTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtLogTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtLogTanCd.TabIndex = 1

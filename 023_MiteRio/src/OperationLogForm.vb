@@ -70,23 +70,23 @@ Public Class OperationLogForm
 
             '前回終了時のウィンドウ状態・位置を復元する
             pnl1.Dock = DockStyle.Fill
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strWinState) = 0 And strWinState <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWinState) = 0 And strWinState <> "" Then
                 ' A maximized or minimized state skips the saved size and position, so a minimized
                 ' form reopens at the designer size. A value CInt cannot read throws and aborts
                 ' the form through the Catch.
                 If strWinState = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strWinState <> CStr(FormWindowState.Minimized) Then
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWinState) = 0 And strWinState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWinState) = 0 And strWinState <> "" Then
                         Me.Width = CInt(strWinState)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWinState) = 0 And strWinState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWinState) = 0 And strWinState <> "" Then
                         Me.Height = CInt(strWinState)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWinState) = 0 And strWinState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWinState) = 0 And strWinState <> "" Then
                         Me.Top = CInt(strWinState)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWinState) = 0 And strWinState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWinState) = 0 And strWinState <> "" Then
                         Me.Left = CInt(strWinState)
                     End If
                 End If
@@ -152,12 +152,12 @@ Public Class OperationLogForm
         Try
             ' The Finally block reports and switches to InitErr only if strMsg is non-empty after
             ' this call. Otherwise the screen keeps its designer state.
-            If AppGlobals.FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0 Then
                 Exit Sub
             End If
 
             'ファンクションキーの表示名称を定義
-            Call ControlHelper.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             Call SubChangeMode(MyMode.Init)
 
@@ -184,19 +184,19 @@ Public Class OperationLogForm
         ' CType on the enum writes its number, the same form CStr produces when the constructor
         ' reads it back. Size and position are saved even when maximized or minimized, and the
         ' constructor skips them in those states.
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
-        Call IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
         ' Logged on every close, whatever the close reason.
-        Call AppGlobals.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
     End Sub
 
     Private Sub OperationLogForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' F1 is ignored while a drop-down is open or the form is disabled, which also stops a
         ' second search starting while one runs.
-        If Not ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             If Me.Enabled Then
 
                 Select Case e.KeyCode
@@ -288,7 +288,7 @@ Public Class OperationLogForm
 
         Try
             '操作ログ書込み
-            Call AppGlobals.FK01_WriteOpeLog("表示", "ログ保持期間: " & m_Joken.SaveLogM & "ヶ月")
+            Call FK01.FK01_WriteOpeLog("表示", "ログ保持期間: " & m_Joken.SaveLogM & "ヶ月")
 
             Dim UpdMonth As String
             Do '正しい入力がされるまで聞く
@@ -328,7 +328,7 @@ Public Class OperationLogForm
             'ログ保持期間登録のため
             m_Joken.SaveLogM = CInt(UpdMonth)
 
-            Call AppGlobals.FK01_WriteOpeLog("設定", "設定後のログ保持期間: " & m_Joken.SaveLogM & "ヶ月")
+            Call FK01.FK01_WriteOpeLog("設定", "設定後のログ保持期間: " & m_Joken.SaveLogM & "ヶ月")
             Call WriteUnyo_SaveLogMonth()
 
             ' The label changes only after the new value is logged and WriteUnyo_SaveLogMonth
@@ -355,7 +355,7 @@ Public Class OperationLogForm
             Me.Cursor = Cursors.WaitCursor
 
             'ログイン担当を保持
-            Call AppGlobals.FK01_WriteOpeLog("検索", "担当者コード：" & txtLogTanCd.Text & ", 操作日: " & txtOpeYmdFr.Text & "～" & txtOpeYmdTo.Text)
+            Call FK01.FK01_WriteOpeLog("検索", "担当者コード：" & txtLogTanCd.Text & ", 操作日: " & txtOpeYmdFr.Text & "～" & txtOpeYmdTo.Text)
 
             If intRet < 0 Then
                 Exit Sub
@@ -372,7 +372,7 @@ Public Class OperationLogForm
 
             '「処理中」ダイアログを開く
             If m_frmSyori Is Nothing Then
-                m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
@@ -411,7 +411,7 @@ Public Class OperationLogForm
             End If
 
             If m_frmSyori IsNot Nothing Then
-                Call AppGlobals.FK01_FncToTopGamen(Me.Handle, strMsg)
+                Call FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
             End If
@@ -430,7 +430,7 @@ Public Class OperationLogForm
             ' re-enabled and any message is still shown.
             Try
                 If m_frmSyori IsNot Nothing Then
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If

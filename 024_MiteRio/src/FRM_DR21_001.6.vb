@@ -157,7 +157,7 @@ Partial Public Class FRM_DR21_001
 
             Ret = gcnnMain.ExecuteAdapter(StbChk.ToString(), DtStBd, "")
             ' Inv returns 15 without a message. Any other failure returns -255 with a message.
-            If Ret <> Com01Def.Com01Err.Normal Then
+            If Ret <> Com01Def.Com01Err.Ok Then
                 If Ret = Com01Def.Com01Err.Inv Then
                     intRet = 15
                     Return intRet

@@ -155,7 +155,7 @@ Public Class FRM_FK26_SIHA
 		Try
 			Dim row As DataRow = Nothing
 
-			lblSimeYmd.Text = DateUtil.Com06_DayFmt(MDL_LS11_Main.m_Joken.SimeYmd)
+			lblSimeYmd.Text = Com06.Com06_DayFmt(MDL_LS11_Main.m_Joken.SimeYmd)
 
 			lblSihskCd.Text = CStr(m_sihskDr("SIHSK_CD"))
 			lblSihskNm1.Text = CStr(m_sihskDr("SIHSK_NM1"))
@@ -165,33 +165,33 @@ Public Class FRM_FK26_SIHA
 			lblZenkai.BackColor = CtlDef.lockedBackColor
 			' The brought-forward balance is the opening balance plus the previous balance, e.g.
 			' 10,000 + 2,500 shows 12,500.
-			lblZenkai.Text = DateUtil.ToCurrency(CDec(m_sihskDr("ST_SHZN_KIN")) + CDec(m_sihskDr("ZENKAI")))
+			lblZenkai.Text = Com06.ToCurrency(CDec(m_sihskDr("ST_SHZN_KIN")) + CDec(m_sihskDr("ZENKAI")))
 
 			'今回支払額
 			lblKonkaiPay.BackColor = CtlDef.lockedBackColor
-			lblKonkaiPay.Text = DateUtil.ToCurrency(CDec(m_sihskDr("SIH_KIN")))
+			lblKonkaiPay.Text = Com06.ToCurrency(CDec(m_sihskDr("SIH_KIN")))
 
 			'繰越
 			lblKurikosi.BackColor = CtlDef.lockedBackColor
-			lblKurikosi.Text = DateUtil.ToCurrency(CDec(m_sihskDr("KURIKOSI")))
+			lblKurikosi.Text = Com06.ToCurrency(CDec(m_sihskDr("KURIKOSI")))
 
 			lblKonkaiSir_Nuki.BackColor = CtlDef.lockedBackColor
 
 			' This is the tax-exclusive purchase: the total minus the lump-sum tax, e.g. 11,000 −
 			' 1,000 shows 10,000.
-			lblKonkaiSir_Nuki.Text = DateUtil.ToCurrency(CDec(m_sihskDr("SIR_KIN")) - CDec(m_sihskDr("IKKATUZEI")))
+			lblKonkaiSir_Nuki.Text = Com06.ToCurrency(CDec(m_sihskDr("SIR_KIN")) - CDec(m_sihskDr("IKKATUZEI")))
 
 			'今回消費税額
 			lblKonkaiZei.BackColor = CtlDef.lockedBackColor
-			lblKonkaiZei.Text = DateUtil.ToCurrency(CDec(m_sihskDr("IKKATUZEI")))
+			lblKonkaiZei.Text = Com06.ToCurrency(CDec(m_sihskDr("IKKATUZEI")))
 
 			'今回仕入額
 			lblKonkaiSir.BackColor = CtlDef.lockedBackColor
-			lblKonkaiSir.Text = DateUtil.ToCurrency(CDec(m_sihskDr("SIR_KIN")))
+			lblKonkaiSir.Text = Com06.ToCurrency(CDec(m_sihskDr("SIR_KIN")))
 
 			'今回支払残
 			lblKonkaiZan.BackColor = CtlDef.lockedBackColor
-			lblKonkaiZan.Text = DateUtil.ToCurrency(CDec(m_sihskDr("KONZAN")))
+			lblKonkaiZan.Text = Com06.ToCurrency(CDec(m_sihskDr("KONZAN")))
 
 			'事業所
 			lblJigyoRm.BackColor = CtlDef.lockedBackColor
@@ -232,7 +232,7 @@ Public Class FRM_FK26_SIHA
 
 					If i = 0 Then
 						'先頭行の時はそのままセット
-						.Cells(row_BLine, enmCol.Ymd).Text = DateUtil.Com06_DayFmt(CStr(row.Item("DEN_YMD")))
+						.Cells(row_BLine, enmCol.Ymd).Text = Com06.Com06_DayFmt(CStr(row.Item("DEN_YMD")))
 						.Cells(row_BLine, enmCol.DenNo).Text = CStr(row.Item("DEN_NO"))
 						.Cells(row_BLine, enmCol.SirskRm).Text = CStr(row.Item("SIRSK_RM"))
 					Else
@@ -267,7 +267,7 @@ Public Class FRM_FK26_SIHA
 							' Reset the running total only after the subtotal is written, so the
 							' new slip's first line starts from zero.
 							decDenSumKin_BLine = 0
-							.Cells(row_BLine, enmCol.Ymd).Text = DateUtil.Com06_DayFmt(CStr(row.Item("DEN_YMD")))
+							.Cells(row_BLine, enmCol.Ymd).Text = Com06.Com06_DayFmt(CStr(row.Item("DEN_YMD")))
 							.Cells(row_BLine, enmCol.DenNo).Text = CStr(row.Item("DEN_NO"))
 							.Cells(row_BLine, enmCol.SirskRm).Text = CStr(row.Item("SIRSK_RM"))
 
@@ -393,7 +393,7 @@ Public Class FRM_FK26_SIHA
 			End If
 
 			'仕入入力または支払入力を呼び出す
-			ret = AppContext.FK01_GetKengen(strWinId, gstrInpMan, intKengen, strMsg)
+			ret = FK01.FK01_GetKengen(strWinId, gstrInpMan, intKengen, strMsg)
 
 			If ret <> 0 Then
 				Exit Sub
@@ -426,7 +426,7 @@ Public Class FRM_FK26_SIHA
 									   gstrTanmatuName & " " & "0" & " " & "即時修正" & " " & strDataNo
 
 			'ハンドル取得
-			ret = AppContext.FK01_FncCheckHyojiPG(strWinId, vHandle, strMsg)
+			ret = FK01.FK01_FncCheckHyojiPG(strWinId, vHandle, strMsg)
 			If ret < 0 Then
 				Exit Sub
 			ElseIf ret = 15 Then
@@ -440,7 +440,7 @@ Public Class FRM_FK26_SIHA
 			strPgName = ""
 
 			'起動済みか判断する
-			ret = AppContext.FK01_FncEntry_PGID(strWinId, strKeyName, strPgName, strMsg, False)
+			ret = FK01.FK01_FncEntry_PGID(strWinId, strKeyName, strPgName, strMsg, False)
 			If ret <> 0 Then
 				' A positive result means another terminal is running it. A negative result keeps
 				' the message set by the call.

@@ -26,11 +26,11 @@ Public Class FRM_LS11_002
             Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '仕入先区分名の表示
-            Me.lblSirskKbnNm1.Text = AppContext.gstrSIRSK_KBN1
-            Me.lblSirskKbnNm2.Text = AppContext.gstrSIRSK_KBN2
-            Me.lblSirskKbnNm3.Text = AppContext.gstrSIRSK_KBN3
-            Me.lblSirskKbnNm4.Text = AppContext.gstrSIRSK_KBN4
-            Me.lblSirskKbnNm5.Text = AppContext.gstrSIRSK_KBN5
+            Me.lblSirskKbnNm1.Text = FK01.gstrSIRSK_KBN1
+            Me.lblSirskKbnNm2.Text = FK01.gstrSIRSK_KBN2
+            Me.lblSirskKbnNm3.Text = FK01.gstrSIRSK_KBN3
+            Me.lblSirskKbnNm4.Text = FK01.gstrSIRSK_KBN4
+            Me.lblSirskKbnNm5.Text = FK01.gstrSIRSK_KBN5
 
             '初期表示
             If InitControl(strErrMsg) < 0 Then
@@ -118,7 +118,7 @@ Public Class FRM_LS11_002
             End If
 
             'プリンタ保存
-            Call Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
 
             ' This is reached only after the conditions and the printer name are stored. An
             ' exception from either leaves the dialog open.
@@ -199,7 +199,7 @@ Public Class FRM_LS11_002
             ' The section is the form name with 002 replaced by 001, so FRM_LS11_002 reads section
             ' FRM_LS11_001. This must match the section OK writes to. The INI value is used only
             ' when the read returns 0 and is not empty.
-            If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strIni) = 0 And strIni <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strIni) = 0 And strIni <> "" Then
                 strSelect = Trim(strIni)
             End If
 

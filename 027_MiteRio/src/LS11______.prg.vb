@@ -49,7 +49,7 @@ Module MDL_LS11_Main
                 Exit Sub
             End If
 
-            AppContext.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using frmMain As New FRM_LS11_001
                 ' The form's constructor can set Abort to end startup without showing the screen.
@@ -57,7 +57,7 @@ Module MDL_LS11_Main
                     Application.Run(frmMain)
                 End If
             End Using
-            AppContext.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -115,7 +115,7 @@ Module MDL_LS11_001
             ' The office defaults to the login office only under this setting. Otherwise it starts
             ' empty.
             If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
-                JigyouCd = AppContext.gstrInpJigyou
+                JigyouCd = FK01.gstrInpJigyou
             Else
                 JigyouCd = ""
             End If

@@ -11,6 +11,6 @@ Module MDL_LU02_Main
     ''' <summary>
     ''' Progress form whose cancel button SetOtherValue polls after every row.
     ''' </summary>
-    Public m_frmSyori As New frmBarSyori(System.Windows.Forms.ProgressBarStyle.Blocks, True)
+    Public m_frmSyori As New FRM_COM09_001(System.Windows.Forms.ProgressBarStyle.Blocks, True)
 
 End Module

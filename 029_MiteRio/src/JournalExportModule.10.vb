@@ -9,10 +9,10 @@ Partial Module JournalExportModule
     '2101:まとめの最後の行
     '2111:まとめてない最初で最後の行
 
-    Private Function ReadWkData_Uri_4_Gokei(ByRef PI_frmSyori As ProcessingForm, PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Uri_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
         ' Stays -255 unless a path sets another code, so any unexpected exit reports failure.
         Dim rtn As Integer = -255
-        Dim eErr As DatabaseDefinitions.Com01Err
+        Dim eErr As Com01Def.Com01Err
         Dim sSql As String
         Dim dsTmp As DataSet = Nothing
         Dim TmpGrpKey As typGrpKey
@@ -34,7 +34,7 @@ Partial Module JournalExportModule
             sSql = sSql & "FROM "
             sSql = sSql & " ("
             sSql = sSql & "SELECT "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " SW.M28_YAYOI_BMN, "
             Else
                 sSql = sSql & " SPACE(24) AS M28_YAYOI_BMN, "
@@ -95,7 +95,7 @@ Partial Module JournalExportModule
             sSql = sSql & " INNER JOIN C81_YAYOI AS YSM ON "
             sSql = sSql & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the SQL literal stays intact.
-            sSql = sSql & "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            sSql = sSql & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             sSql = sSql & "   YSM.TENKI_KBN = " & genmTenkiKbn.gensen & ") "
 
             sSql = sSql & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
@@ -103,7 +103,7 @@ Partial Module JournalExportModule
 
             sSql = sSql & "WHERE "
             sSql = sSql & " SW.KEIJO_FL = " & genmKeijoFl.syori & " AND "
-            sSql = sSql & " NOT (SW.TAX_PROC_FL IN ( " & FkDefs.genmTaxProcFl.allocation & ", " & FkDefs.genmTaxProcFl.main & ") AND SW.ZEIDEN_FL = " & FkDefs.genmZeidenFl.ari & ") AND "
+            sSql = sSql & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.allocation & ", " & FKDef.genmTaxProcFl.main & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ari & ") AND "
             If PI_IsAkaTenki Then
                 sSql = sSql & " SW.DATA_KBN <> " & genmDataKbn.gensen & " "
             Else
@@ -111,7 +111,7 @@ Partial Module JournalExportModule
             End If
             sSql = sSql & "GROUP BY "
 
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " SW.M28_YAYOI_BMN, "
             End If
             sSql = sSql & " SW.DENKU_CD, "
@@ -158,18 +158,18 @@ Partial Module JournalExportModule
             ' consecutive. The group-break loop relies on this; unsorted rows would split one
             ' department into several groups.
             sSql = sSql & "ORDER BY "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " WK.M28_YAYOI_BMN, WK.KARI_KMK, WK.DENKU_CD "
             Else
                 sSql = sSql & " WK.KARI_KMK, WK.DENKU_CD "
             End If
 
             dsTmp = New DataSet()
-            eErr = FkMain.gcnnMain.ExecuteAdapter(sSql, dsTmp, "")
+            eErr = FK01.gcnnMain.ExecuteAdapter(sSql, dsTmp, "")
             ' An Inv result returns 15 with no message. Any other failure keeps -255 and sets
             ' the message.
-            If eErr <> DatabaseDefinitions.Com01Err.Suc Then
-                If eErr = DatabaseDefinitions.Com01Err.Inv Then
+            If eErr <> Com01Def.Com01Err.Ok Then
+                If eErr = Com01Def.Com01Err.Inv Then
                     rtn = 15
                 Else
                     PO_ErrMsg = "弥生仕訳ワーク(売上)の読み込みに失敗しました。"
@@ -201,10 +201,10 @@ Partial Module JournalExportModule
                         ' it uses the day form of the start date.
                         TmpGrpKey.DEN_YMD = VoucherDateTo.Trim()
                     Else
-                        TmpGrpKey.DEN_YMD = DateConversion.Com06_99toDD(VoucherDateFrom.Trim())
+                        TmpGrpKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim())
                     End If
                     TmpGrpKey.TORISK_CD = ""
-                    TmpGrpKey.TAX_PROC_FL = FkDefs.genmTaxProcFl.none
+                    TmpGrpKey.TAX_PROC_FL = FKDef.genmTaxProcFl.none
                     TmpGrpKey.TORISK_YAYOI_HJO = ""
                     TmpGrpKey.BUKA_YAYOI_BMN = CStr(dsTmp.Tables(0).Rows(i).Item("M28_YAYOI_BMN")).Trim()
 
@@ -251,7 +251,7 @@ Partial Module JournalExportModule
                     .DENPYO_YMD = TmpGrpKey.DEN_YMD
                     .KARI_KMK = CStr(dsTmp.Tables(0).Rows(i).Item("KARI_KMK")).Trim()
                     .KARI_HJO = ""
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         ' A flag of 1 takes the grouping department. Any other value uses the
                         ' fixed department from the settings row.
                         If CInt(dsTmp.Tables(0).Rows(i).Item("C81_KARI_BMN_FL")) = 1 Then
@@ -270,7 +270,7 @@ Partial Module JournalExportModule
                     .KARI_ZEI = CDec(dsTmp.Tables(0).Rows(i).Item("KARI_ZEI"))
                     .KASI_KMK = CStr(dsTmp.Tables(0).Rows(i).Item("KASI_KMK")).Trim()
                     .KASI_HJO = ""
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(dsTmp.Tables(0).Rows(i).Item("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(TmpGrpKey.BUKA_YAYOI_BMN)
                         Else
@@ -297,7 +297,7 @@ Partial Module JournalExportModule
                             ' each date plus the voucher-type name.
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(dsTmp.Tables(0).Rows(i).Item("DENKU_RM")).Trim()
                         Else
-                            .TEKIYOU = Right(DateConversion.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(dsTmp.Tables(0).Rows(i).Item("DENKU_RM")).Trim()
+                            .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(dsTmp.Tables(0).Rows(i).Item("DENKU_RM")).Trim()
                         End If
                     End If
 

@@ -30,7 +30,7 @@ Partial Module JournalExportModule
     ' *-----------------------------------------------------------------------
     ' * * * 戻り値　：0:正常
     '########################################################################
-    Private Function ReadWkData_Nyk_1_Denpyo(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Nyk_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001,
                                              ByVal PI_IsAkaTenki As Boolean,
                                              ByRef PO_ErrMsg As String) As Integer
 
@@ -39,7 +39,7 @@ Partial Module JournalExportModule
         ReadWkData_Nyk_1_Denpyo = -255
 
         Dim strSql As String = Nothing
-        Dim TnOpr As DatabaseDefinitions.Com01Err
+        Dim TnOpr As Com01Def.Com01Err
         Dim dsWk As DataSet = Nothing
         Dim intMaxCnt As Integer = 0
         Dim setCnt As Integer = 0
@@ -174,9 +174,9 @@ Partial Module JournalExportModule
 
             '読込み結果による分岐
             Select Case TnOpr
-                Case DatabaseDefinitions.Com01Err.Nml
+                Case Com01Def.Com01Err.Ok
                     '正常終了、エラーなしの場合
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'データ該当せずの場合
                     ReadWkData_Nyk_1_Denpyo = 15
                     ' Returns before the array is extended, so g_NykSiwake is left unchanged.

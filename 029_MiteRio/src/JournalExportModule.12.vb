@@ -8,14 +8,14 @@ Partial Module JournalExportModule
     '　機能　　：債務データを読込み
     '　備考　　：
     '------------------------------------------------------------------------------------------------------------------------
-    Private Function ReadWkData_Nyk_2_DayGrp(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function ReadWkData_Nyk_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001, _
                               ByVal PI_IsAkaTenki As Boolean, _
                               ByRef PO_ErrMsg As String) As Integer
 
         ' Return values: 0 on success, 15 when the database call returns Inv, -100 on cancel, and
         ' -255 on any other failure, with the message in PO_ErrMsg.
         Dim rtn As Integer = -255
-        Dim dbRtn As DatabaseDefinitions.Com01Err
+        Dim dbRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim wkDataCnt As Integer
@@ -34,7 +34,7 @@ Partial Module JournalExportModule
             strSQL += " ("
             strSQL += "SELECT "
             strSQL += " SW.DEN_YMD, "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL += " SW.M28_YAYOI_BMN, "
             Else
                 ' A blank 24-character column keeps M28_YAYOI_BMN present for the loop. It trims
@@ -83,7 +83,7 @@ Partial Module JournalExportModule
             strSQL += " INNER JOIN C81_YAYOI AS YSM ON "
             strSQL += "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays intact.
-            strSQL += "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            strSQL += "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL += "   YSM.TENKI_KBN = " & CStr(2) & ") "
             strSQL += "WHERE "
             If PI_IsAkaTenki Then
@@ -93,7 +93,7 @@ Partial Module JournalExportModule
             End If
             strSQL += "GROUP BY "
             strSQL += " SW.DEN_YMD, "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL += " SW.M28_YAYOI_BMN, "
             End If
             strSQL += " SW.DENKU_CD, "
@@ -124,7 +124,7 @@ Partial Module JournalExportModule
             ' Drops groups whose amount, tax-exclusive amount and tax all sum to zero.
             strSQL += " NOT (WK.KIN = 0 AND WK.ZEIOFF = 0 AND WK.ZEI = 0) "            '突合ずれ調整の行は除く
             strSQL += "ORDER BY "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' Rows must stay sorted by date then department, because the loop below starts a
                 ' new group whenever either value differs from the previous row; any other order
                 ' would split one date and department into several groups.
@@ -135,9 +135,9 @@ Partial Module JournalExportModule
 
 
             ds = New DataSet
-            dbRtn = FkMain.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            dbRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             If dbRtn <> 0 Then
-                If dbRtn = DatabaseDefinitions.Com01Err.Inv Then
+                If dbRtn = Com01Def.Com01Err.Inv Then
                     rtn = 15
                 Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の読み込みに失敗しました。"
@@ -218,7 +218,7 @@ Partial Module JournalExportModule
                     Else
                         .KARI_HJO = ""
                     End If
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CType(wkRow.Item("C81_KARI_BMN_FL"), Integer) = 1 Then
                             ' With flag 1 the group's own department is used; otherwise the fixed
                             ' department from the master.
@@ -231,7 +231,7 @@ Partial Module JournalExportModule
                     End If
                     Dim rtnzeirit As Integer = 0
 
-                    rtnzeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "A2", wkGrpKey.DEN_YMD)
+                    rtnzeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "A2", wkGrpKey.DEN_YMD)
 
                     ' The rate is appended to the master tax category. For example, category X
                     ' with rate 10 gives "X10%". A blank category leaves just "10%", which the
@@ -247,7 +247,7 @@ Partial Module JournalExportModule
                     Else
                         .KASI_HJO = ""
                     End If
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CType(wkRow.Item("C81_KASI_BMN_FL"), Integer) = 1 Then
                             .KASI_BMN = Trim(wkGrpKey.BUKA_YAYOI_BMN)
                         Else
@@ -257,7 +257,7 @@ Partial Module JournalExportModule
                         .KASI_BMN = ""
                     End If
 
-                    rtnzeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "A2", wkGrpKey.DEN_YMD)
+                    rtnzeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "A2", wkGrpKey.DEN_YMD)
 
                     .KASI_ZEIKBN = CType(wkRow.Item("C81_KASI_ZEIKBN"), String).Trim() & CType(rtnzeirit, String) & "%"
                     If .KASI_ZEIKBN = CType(rtnzeirit, String) & "%" Then .KASI_ZEIKBN = "対象外"
@@ -269,7 +269,7 @@ Partial Module JournalExportModule
                     ' An empty master description falls back to the slash-formatted date plus
                     ' DENKU_RM.
                     If .TEKIYOU = "" Then
-                        .TEKIYOU = DateConversion.ToYMDFormat(wkGrpKey.DEN_YMD, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CType(wkRow.Item("DENKU_RM"), String).Trim()
+                        .TEKIYOU = Com06.ToYMDFormat(wkGrpKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CType(wkRow.Item("DENKU_RM"), String).Trim()
                     End If
                     .BANGOU = CType(wkRow.Item("TEG_NO"), String).Trim
                     .KIJITU = CType(wkRow.Item("TEG_YMD"), String).Trim

@@ -20,7 +20,7 @@ Partial Module JournalExportModule
     ' 方法     :  入金抽出条件（C81_YAYOI）をもとに
     '           :  仕訳情報（弥生仕訳ワーク）を読み込む
     '---------------------------------------------------------------------------------------
-    Private Function ReadWkData_Nyk_3_ToriskGrp(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Nyk_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001,
                                                         ByVal PI_IsAkaTenki As Boolean,         '赤訂正分は True を指定
                                                         ByRef PO_ErrMsg As String _
                                                         ) As Integer
@@ -29,7 +29,7 @@ Partial Module JournalExportModule
         ' stays in place when an exception is caught.
         ReadWkData_Nyk_3_ToriskGrp = -255
 
-        Dim ret As DatabaseDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim s_sql As String
         Dim ds As DataSet = Nothing
         Dim i As Integer
@@ -166,10 +166,10 @@ Partial Module JournalExportModule
 
             ret = gcnnMain.ExecuteAdapter(s_sql, ds, "")
 
-            If ret <> DatabaseDefinitions.Com01Err.Suc Then
+            If ret <> Com01Def.Com01Err.Ok Then
 
                 ' No matching data counts as a warning and leaves PO_ErrMsg empty.
-                If ret = DatabaseDefinitions.Com01Err.Inv Then
+                If ret = Com01Def.Com01Err.Inv Then
                     'ワーニング(該当データなし)
                     ReadWkData_Nyk_3_ToriskGrp = 15
                     GoTo proc_exit

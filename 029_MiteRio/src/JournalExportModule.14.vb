@@ -28,7 +28,7 @@ Partial Module JournalExportModule
     ''' 15:該当データ無し	
     ''' 上記に該当しない場合、エラー番号をセット
     ''' </returns>
-    Private Function ReadWkData_Nyk_4_Gokei(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Nyk_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001,
                                         PI_IsAkaTenki As Boolean,
                                         ByRef PO_ErrMsg As String) As Integer
 
@@ -44,7 +44,7 @@ Partial Module JournalExportModule
         Dim typBuka_BK As typGrpKey                 'ブレイクキー
         Dim IsNewBuka As Boolean
 
-        Dim com01Result As DatabaseDefinitions.Com01Err
+        Dim com01Result As Com01Def.Com01Err
         Dim IsDescChecked As Boolean                        '入金時に逆仕訳チェックが入ったか？
 
         typBuka_BK = New typGrpKey
@@ -62,7 +62,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " ("                                              '----- 集計 開始
             strSQL = strSQL & "SELECT "
 
-            If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "                         '弥生部門コード
             Else
                 ' A blank column keeps the same result shape when departments are off. Every row
@@ -128,7 +128,7 @@ Partial Module JournalExportModule
 
             ' The department column joins the grouping only when it is selected from the table.
             ' Otherwise it is a constant.
-            If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "                     '弥生部門コード
             End If
 
@@ -164,7 +164,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & "ORDER BY "
             ' Department must sort first. The break check in the loop assumes each department's
             ' rows are contiguous.
-            If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " WK.M28_YAYOI_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 strSQL = strSQL & " WK.KASI_KMK, WK.DENKU_CD "
@@ -174,7 +174,7 @@ Partial Module JournalExportModule
             ds = New DataSet
             com01Result = gcnnMain.ExecuteAdapter(strSQL, ds, "")
             If com01Result <> 0 Then
-                If com01Result = DatabaseDefinitions.Com01Err.Inv Then
+                If com01Result = Com01Def.Com01Err.Inv Then
                     ReadWkData_Nyk_4_Gokei = 15
                 Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の読み込みに失敗しました。"
@@ -209,7 +209,7 @@ Partial Module JournalExportModule
                     If g_nSyutuKjn = 0 Then
                         typBuka_BK.DEN_YMD = VoucherDateTo.Trim
                     Else
-                        typBuka_BK.DEN_YMD = DateConversion.Com06_99toDD(VoucherDateFrom.Trim)
+                        typBuka_BK.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
 
                     typBuka_BK.TORISK_CD = ""
@@ -267,7 +267,7 @@ Partial Module JournalExportModule
                     Else
                         .KARI_HJO = ""
                     End If
-                    If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(dsRow.Item("C81_KARI_BMN_FL")) = 1 Then
                             ' With flag 1, the row uses the group's department code. Otherwise it
                             ' uses the fixed code from C81.
@@ -282,7 +282,7 @@ Partial Module JournalExportModule
                     Dim Zeirit As Integer = 0
                     ' The rate is looked up by the group's voucher date, so all rows in a group
                     ' share one rate.
-                    Zeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "A2", typBuka_BK.DEN_YMD)
+                    Zeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "A2", typBuka_BK.DEN_YMD)
 
                     '消費税非課税は内容を「対象外」とする
                     .KARI_ZEIKBN = CStr(dsRow.Item("C81_KARI_ZEIKBN")).Trim & Zeirit & "%"
@@ -302,7 +302,7 @@ Partial Module JournalExportModule
                         .KASI_HJO = ""
                     End If
 
-                    If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(dsRow.Item("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(typBuka_BK.BUKA_YAYOI_BMN)
                         Else
@@ -312,7 +312,7 @@ Partial Module JournalExportModule
                         .KASI_BMN = ""
                     End If
 
-                    Zeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "A2", typBuka_BK.DEN_YMD)
+                    Zeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "A2", typBuka_BK.DEN_YMD)
                     .KASI_ZEIKBN = CStr(dsRow.Item("C81_KASI_ZEIKBN")).Trim & Zeirit & "%"
                     If .KASI_ZEIKBN = Zeirit & "%" Then .KASI_ZEIKBN = "対象外"
 
@@ -327,7 +327,7 @@ Partial Module JournalExportModule
                         If g_nSyutuKjn = 0 Then
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(dsRow.Item("DENKU_RM")).Trim
                         Else
-                            .TEKIYOU = Right(DateConversion.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(dsRow.Item("DENKU_RM")).Trim
+                            .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(dsRow.Item("DENKU_RM")).Trim
                         End If
                     End If
                     .BANGOU = CStr(dsRow.Item("TEG_NO")).Trim           'Com01で文字列化

@@ -25,14 +25,14 @@ Partial Module JournalExportModule
     '
     '   備考：
     '-------------------------------------------------------------------------------
-    Private Function ReadWkData_Sir_1_Denpyo(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function ReadWkData_Sir_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001, _
                                              ByVal PI_IsAkaTenki As Boolean, _
                                              ByRef PO_ErrMsg As String) As Integer
 
         ' Stays -255 when an exception is caught or the adapter fails with anything other than
         ' Inv.
         Dim intRet As Integer = -255
-        Dim cError As DatabaseDefinitions.Com01Err
+        Dim cError As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As System.Data.DataSet = Nothing
         Dim dataRow As System.Data.DataRow
@@ -132,24 +132,24 @@ Partial Module JournalExportModule
             strSQL = strSQL & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Doubling quotes keeps a company code containing an apostrophe from breaking the
             ' literal.
-            strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             ' Posting rules are always taken from the debit-side rows of the rule table.
-            strSQL = strSQL & "   YSM.TENKI_KBN = " & FkDefs.genmTenkiKbn.cnKari & ") "
+            strSQL = strSQL & "   YSM.TENKI_KBN = " & FKDef.genmTenkiKbn.cnKari & ") "
             '231208 M01_KAZEI_HD結合
             strSQL = strSQL & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             strSQL = strSQL & "  (SW.KAZEI_CD = M01H.KAZEI ) "
 
             strSQL = strSQL & "WHERE "
             '計上フラグ = 1
-            strSQL = strSQL & " SW.KEIJO_FL = " & FkDefs.genmKglOnOff.cnON & " AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKglOnOff.cnON & " AND "
             '仮払/仮払か借入金の場合で消費税額がゼロ以外、または課税伝票フラグあり
-            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FkDefs.genmTaxProcFl.cnKaribarai_Karibarai & ", " & FkDefs.genmTaxProcFl.cnKaribarai_Kariire & ") AND  " & _
-                "SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FkDefs.genmZeidenFl.cnZeidenFl_On & ") AND "
+            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.cnKaribarai_Karibarai & ", " & FKDef.genmTaxProcFl.cnKaribarai_Kariire & ") AND  " & _
+                "SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.cnZeidenFl_On & ") AND "
             'データ区分
             If PI_IsAkaTenki = True Then
-                strSQL = strSQL & " SW.DATA_KBN <> " & FkDefs.genmSirDataKbn.cnKari & " "
+                strSQL = strSQL & " SW.DATA_KBN <> " & FKDef.genmSirDataKbn.cnKari & " "
             Else
-                strSQL = strSQL & " SW.DATA_KBN = " & FkDefs.genmSirDataKbn.cnKari & " "
+                strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmSirDataKbn.cnKari & " "
             End If
 
             ' Must list every non-aggregated column selected above, or the query fails. Add any
@@ -213,10 +213,10 @@ Partial Module JournalExportModule
             ds = New System.Data.DataSet
             ' Inv returns 15 with an empty message, while other failures return -255 with a
             ' message.
-            cError = FkMain.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            cError = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             Select Case cError
-                Case DatabaseDefinitions.Com01Err.OK 'エラーなし
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.OK 'エラーなし
+                Case Com01Def.Com01Err.Inv
                     intRet = 15
                     GoTo LBL_END
                 Case Else

@@ -22,9 +22,9 @@ Partial Module JournalExportModule
     '=========================================================================================
     ' 弥生配列データにデータ格納（日付帯列指定・仕入）
     '=========================================================================================
-    Private Function ReadWkData_Sir_2_DayGrp(ByRef PI_frmSyori As ProcessingForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Sir_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCd As DatabaseDefinitions.Com01Err   'DB処理結果
+        Dim RtnCd As Com01Def.Com01Err   'DB処理結果
 
         Dim MyDs As DataSet = Nothing             '読み込んだデータ
         Dim sARG1 As String                       'SQL文格納
@@ -61,7 +61,7 @@ Partial Module JournalExportModule
             sARG1 = sARG1 + " SW.DEN_YMD, "                      '計上日付
 
             '   借方部門
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Enabled Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
                 sARG1 = sARG1 + " SW.M28_YAYOI_BMN, "                '弥生部門
             Else
                 ' The constant column keeps M28_YAYOI_BMN in the result so the loop can read it in
@@ -133,7 +133,7 @@ Partial Module JournalExportModule
             sARG1 = sARG1 + " INNER JOIN C81_YAYOI AS YSM ON "
             sARG1 = sARG1 + "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so it stays inside the SQL literal.
-            sARG1 = sARG1 + "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            sARG1 = sARG1 + "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             sARG1 = sARG1 + "   YSM.TENKI_KBN = 2) "
 
             sARG1 += " LEFT JOIN M01_KAZEI_HD AS M01H ON "
@@ -154,7 +154,7 @@ Partial Module JournalExportModule
             sARG1 += "GROUP BY "
             sARG1 = sARG1 + " SW.DEN_YMD, "                      '計上日付
 
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Enabled Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
                 sARG1 = sARG1 + " SW.M28_YAYOI_BMN, "                '弥生部門
             End If
 
@@ -201,7 +201,7 @@ Partial Module JournalExportModule
             ' Groups whose four debit and credit amounts are all zero produce no journal row.
             sARG1 = sARG1 + " NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) "
             sARG1 = sARG1 + "ORDER BY "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Enabled Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
                 ' The ordering by date, then department, must match the group key checked in the
                 ' loop. Rows of one group have to be contiguous, or a group is split and the first
                 ' and last flags land on the wrong rows.
@@ -211,11 +211,11 @@ Partial Module JournalExportModule
             End If
 
             MyDs = New DataSet
-            RtnCd = FkMain.gcnnMain.ExecuteAdapter(sARG1, MyDs, "")
+            RtnCd = FK01.gcnnMain.ExecuteAdapter(sARG1, MyDs, "")
 
             Select Case RtnCd
                 Case 0
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ReadWkData_Sir_2_DayGrp = 15      'SQL文に誤りあり
                     Exit Function
                 Case Else
@@ -252,7 +252,7 @@ Partial Module JournalExportModule
                     typKey.DEN_YMD = CStr(MyRow.Item("DEN_YMD")).Trim
                     typKey.TORISK_CD = ""
                     ' -1 is passed to GetKariZeiKbn for every row as the tax-processing value.
-                    typKey.TAX_PROC_FL = CType(-1, FkDefs.genmTaxProcFl)
+                    typKey.TAX_PROC_FL = CType(-1, FKDef.genmTaxProcFl)
                     typKey.TORISK_YAYOI_HJO = ""
 
                     '弥生仕訳作成
@@ -334,7 +334,7 @@ Partial Module JournalExportModule
                     End If
 
                     '運用によって借方部門が異なるため以下参照
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Enabled Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
                         If CInt(MyRow.Item("C81_KARI_BMN_FL")) = 1 Then    '借方部門フラグ ( C81_KARI_BMN_FL )=1
                             ' With the flag set, the department comes from the group key, i.e. the
                             ' row's own trimmed department. Otherwise the fixed name from C81 is
@@ -347,7 +347,7 @@ Partial Module JournalExportModule
                         .KARI_BMN = ""
                     End If
 
-                    .KARI_ZEIKBN = GetKariZeiKbn(g_nSirTenkiKbn, typKey.TAX_PROC_FL, CType(CInt(MyRow.Item("ZEIRIT_KBN")), FkDefs.genmZeiRitKbn), CInt(MyRow.Item("ZEIRIT")), CType(CInt(MyRow.Item("ZEIDEN_FL")), FkDefs.genmZeidenFl), gyakuSiwakeFlg)
+                    .KARI_ZEIKBN = GetKariZeiKbn(g_nSirTenkiKbn, typKey.TAX_PROC_FL, CType(CInt(MyRow.Item("ZEIRIT_KBN")), FKDef.genmZeiRitKbn), CInt(MyRow.Item("ZEIRIT")), CType(CInt(MyRow.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), gyakuSiwakeFlg)
                     .KARI_GAK = CDec(MyRow.Item("KARI_GAK"))
                     ' A nonzero zero-tax flag on the debit side forces the debit tax to 0 whatever
                     ' amount was summed.
@@ -358,7 +358,7 @@ Partial Module JournalExportModule
                     End If
                     .KASI_KMK = CStr(MyRow.Item("KASI_KMK")).Trim    '相手科目(貸方科目)
                     .KASI_HJO = ""
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Enabled Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
                         If CInt(MyRow.Item("C81_KASI_BMN_FL")) = 1 Then    '貸方部門フラグ ( C81_KASI_BMN_FL )=1
                             .KASI_BMN = Trim(typKey.BUKA_YAYOI_BMN)            '貸方部門
                         Else
@@ -374,7 +374,7 @@ Partial Module JournalExportModule
                     ' An empty description falls back to the posting date in slash form, a space,
                     ' and the counterpart short name.
                     If .TEKIYOU = "" Then
-                        .TEKIYOU = DateConversion.ToYMDFormat(typKey.DEN_YMD, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(MyRow.Item("DENKU_RM")).Trim
+                        .TEKIYOU = Com06.ToYMDFormat(typKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(MyRow.Item("DENKU_RM")).Trim
                     End If
 
                     .BANGOU = Space(10)                                 '番号

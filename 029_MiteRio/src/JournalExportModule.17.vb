@@ -9,12 +9,12 @@ Partial Module JournalExportModule
     '---------------------------------------------------------------------------
     '   機能：ＤＢサーバに合わせた読込み処理
     '---------------------------------------------------------------------------
-    Private Function ReadWkData_Sir_3_ToriskGrp(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Sir_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001,
                                       ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As String
         Dim dsEXTR As System.Data.DataSet = Nothing
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim rowEXTR As System.Data.DataRow
         Dim nWrkRecCnt As Integer
         Dim nDataCnt As Integer
@@ -44,7 +44,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " SW.SIRSK_CD, "
             strSQL = strSQL & " SW.TAX_PROC_FL, "
             strSQL = strSQL & " SW.M42_YAYOI_HJO, "
-            If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "
             Else
                 ' With departments off, this blank column keeps the row shape and is left out of
@@ -121,21 +121,21 @@ Partial Module JournalExportModule
             strSQL = strSQL & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays closed.
             strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL = strSQL & "   YSM.TENKI_KBN = " & FkDefs.genmTenkiKbn.Sir & ") "
+            strSQL = strSQL & "   YSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Sir & ") "
 
             strSQL = strSQL & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             strSQL = strSQL & "  (SW.KAZEI_CD = M01H.KAZEI ) "
 
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SW.KEIJO_FL = " & FkDefs.genmKeijoFl.Mi & " AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Mi & " AND "
             ' Rows with normal or Nuki tax handling, zero tax and a normal ZEIDEN_FL are left out
             ' before summing.
-            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FkDefs.genmTaxProcFl.Nomal & ", " & FkDefs.genmTaxProcFl.Nuki & ") AND " & _
-                                    " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FkDefs.genmZeidenFl.Nomal & ") AND "
+            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.Nomal & ", " & FKDef.genmTaxProcFl.Nuki & ") AND " & _
+                                    " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Nomal & ") AND "
             If PI_IsAkaTenki = True Then
-                strSQL = strSQL & " SW.DATA_KBN <> " & FkDefs.genmKessanKbn.YoyouKessan & " "
+                strSQL = strSQL & " SW.DATA_KBN <> " & FKDef.genmKessanKbn.YoyouKessan & " "
             Else
-                strSQL = strSQL & " SW.DATA_KBN = " & FkDefs.genmKessanKbn.YoyouKessan & " "
+                strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmKessanKbn.YoyouKessan & " "
             End If
 
 
@@ -145,7 +145,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " SW.TAX_PROC_FL, "
 
             strSQL = strSQL & " SW.M42_YAYOI_HJO, "
-            If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "
             End If
             strSQL = strSQL & " SW.DENKU_CD, "
@@ -199,7 +199,7 @@ Partial Module JournalExportModule
             ' the loop below starts a new group only when that key changes; any other order would
             ' split one group into several first/last runs.
             strSQL = strSQL & "ORDER BY "
-            If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " WK.SIRSK_CD, WK.TAX_PROC_FL, WK.M28_YAYOI_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 strSQL = strSQL & " WK.SIRSK_CD, WK.TAX_PROC_FL, WK.KASI_KMK, WK.DENKU_CD "
@@ -207,8 +207,8 @@ Partial Module JournalExportModule
 
             dsEXTR = New DataSet()
             rtn = gcnnMain.ExecuteAdapter(strSQL, dsEXTR, "")
-            If rtn <> DatabaseDefinitions.Com01Err.Nml Then
-                If rtn = DatabaseDefinitions.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok Then
+                If rtn = Com01Def.Com01Err.Inv Then
                     ReadWkData_Sir_3_ToriskGrp = 15
                 Else
                     PO_ErrMsg = "弥生仕訳ワーク(仕入)の読み込みに失敗しました。"
@@ -225,7 +225,7 @@ Partial Module JournalExportModule
             ' These start values cannot match a trimmed row value, and TAX_PROC_FL is -1, so the
             ' first row always starts a new group.
             typGrpKeyT.TORISK_CD = "*---Dummy---*"
-            typGrpKeyT.TAX_PROC_FL = CType(-1, FkDefs.genmTaxProcFl)
+            typGrpKeyT.TAX_PROC_FL = CType(-1, FKDef.genmTaxProcFl)
             typGrpKeyT.BUKA_YAYOI_BMN = "*---Dummy---*"
 
             nDataCnt = 0
@@ -312,7 +312,7 @@ Partial Module JournalExportModule
                         End If
                     End If
 
-                    If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(rowEXTR("C81_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = Trim(typGrpKeyT.BUKA_YAYOI_BMN)
                         Else
@@ -322,7 +322,7 @@ Partial Module JournalExportModule
                         .KARI_BMN = ""
                     End If
 
-                    .KARI_ZEIKBN = GetKariZeiKbn(g_nSirTenkiKbn, typGrpKeyT.TAX_PROC_FL, CType(CInt(rowEXTR("ZEIRIT_KBN")), FkDefs.genmZeiRitKbn), CInt(rowEXTR("ZEIRIT")), CType(CInt(rowEXTR("ZEIDEN_FL")), FkDefs.genmZeidenFl), IsGyakuSiwakeFlg)
+                    .KARI_ZEIKBN = GetKariZeiKbn(g_nSirTenkiKbn, typGrpKeyT.TAX_PROC_FL, CType(CInt(rowEXTR("ZEIRIT_KBN")), FKDef.genmZeiRitKbn), CInt(rowEXTR("ZEIRIT")), CType(CInt(rowEXTR("ZEIDEN_FL")), FKDef.genmZeidenFl), IsGyakuSiwakeFlg)
 
                     .KARI_GAK = CDec(rowEXTR("KARI_GAK"))
                     ' Under Option Strict Off any non-zero flag counts as True, and the debit tax
@@ -341,7 +341,7 @@ Partial Module JournalExportModule
                         .KASI_HJO = CStr(rowEXTR("C81_KASI_HJO")).Trim
                     End If
 
-                    If gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(rowEXTR("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(typGrpKeyT.BUKA_YAYOI_BMN)
                         Else

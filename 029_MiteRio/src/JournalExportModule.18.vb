@@ -19,10 +19,10 @@ Partial Module JournalExportModule
     '   詳細：仕入伝票(転記区分:4)の場合、金額の符号を逆転し、金額を集計する
     '   備考：
     '==============================================================================
-    Private Function ReadWkData_Sir_4_Gokei(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function ReadWkData_Sir_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, _
                               ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        Dim iRetCode As DatabaseDefinitions.Com01Err
+        Dim iRetCode As Com01Def.Com01Err
         Dim sSQL As String
         Dim dsData As DataSet = Nothing
         Dim nCnt As Integer
@@ -48,7 +48,7 @@ Partial Module JournalExportModule
             sSQL = sSQL & "FROM "
             sSQL = sSQL & " ("
             sSQL = sSQL & "SELECT "
-            If FkMain.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " SW.M28_YAYOI_BMN, "
             Else
                 sSQL = sSQL & " SPACE(24) AS M28_YAYOI_BMN, "
@@ -115,7 +115,7 @@ Partial Module JournalExportModule
             sSQL = sSQL & " INNER JOIN C81_YAYOI AS YSM ON "
             sSQL = sSQL & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Quotes are doubled because the company code is placed inside an SQL string literal.
-            sSQL = sSQL & "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            sSQL = sSQL & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             sSQL = sSQL & "   YSM.TENKI_KBN = " & CStr(4) & ") "
             sSQL = sSQL & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             sSQL = sSQL & "  (SW.KAZEI_CD = M01H.KAZEI ) "
@@ -137,7 +137,7 @@ Partial Module JournalExportModule
             End If
 
             sSQL = sSQL & "GROUP BY "
-            If FkMain.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " SW.M28_YAYOI_BMN, "
             End If
             sSQL = sSQL & " SW.DENKU_CD, "
@@ -186,16 +186,16 @@ Partial Module JournalExportModule
             ' Rows must come out grouped by department for the group-break test in the loop to
             ' work, and by credit account and slip class within each department.
             sSQL = sSQL & "ORDER BY "
-            If FkMain.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " WK.M28_YAYOI_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 sSQL = sSQL & " WK.KASI_KMK, WK.DENKU_CD "
             End If
 
             dsData = New DataSet
-            iRetCode = FkMain.gcnnMain.ExecuteAdapter(sSQL, dsData, "")
-            If iRetCode <> DatabaseDefinitions.Com01Err.Normal Then
-                If iRetCode = DatabaseDefinitions.Com01Err.Inv Then
+            iRetCode = FK01.gcnnMain.ExecuteAdapter(sSQL, dsData, "")
+            If iRetCode <> Com01Def.Com01Err.Ok Then
+                If iRetCode = Com01Def.Com01Err.Inv Then
                     ReadWkData_Sir_4_Gokei = 15
                 Else
                     PO_ErrMsg = "弥生仕訳ワーク(仕入)の読み込みに失敗しました。"
@@ -238,7 +238,7 @@ Partial Module JournalExportModule
                     If g_nSyutuKjn = genmSyutuKjn.EndOut Then
                         rowSirGrp.DEN_YMD = CStr(VoucherDateTo).Trim
                     Else
-                        rowSirGrp.DEN_YMD = DateConversion.Com06_99toDD(CStr(VoucherDateFrom).Trim)        '計上
+                        rowSirGrp.DEN_YMD = Com06.Com06_99toDD(CStr(VoucherDateFrom).Trim)        '計上
                     End If
                     rowSirGrp.TORISK_CD = ""
                     rowSirGrp.TAX_PROC_FL = CType(-1, genmTaxProcFl)
@@ -298,7 +298,7 @@ Partial Module JournalExportModule
                         .KARI_KMK = CStr(drRow("KARI_KMK")).Trim
                         .KARI_HJO = ""
                     End If
-                    If FkMain.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                         If CInt(drRow("C81_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = Trim(rowSirGrp.BUKA_YAYOI_BMN)
                         Else
@@ -320,7 +320,7 @@ Partial Module JournalExportModule
 
                     .KASI_KMK = CStr(drRow("KASI_KMK")).Trim
                     .KASI_HJO = ""
-                    If FkMain.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
                         If CInt(drRow("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(rowSirGrp.BUKA_YAYOI_BMN)
                         Else
@@ -340,7 +340,7 @@ Partial Module JournalExportModule
                             ' description.
                             .TEKIYOU = Right(CStr(VoucherDateFrom), 4) & "～" & Right(CStr(VoucherDateTo), 4) & " " & CStr(drRow("DENKU_RM")).Trim
                         Else
-                            .TEKIYOU = Right(DateConversion.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(drRow("DENKU_RM")).Trim
+                            .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(drRow("DENKU_RM")).Trim
                         End If
                     End If
                     .BANGOU = Space(10)

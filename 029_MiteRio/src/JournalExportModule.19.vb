@@ -35,7 +35,7 @@ Partial Module JournalExportModule
     '　 請求明細・入出金明細の摘要をそのまま利用する
     '------------------------------------------------------------------------------------
 
-    Private Function ReadWkData_Sha_1_Denpyo(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Sha_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001,
                                           ByVal PI_IsAkaTenki As Boolean,
                                           ByRef PO_ErrMsg As String,
                                           Optional ByVal PI_MiharaiKariKmk As String = "",
@@ -44,7 +44,7 @@ Partial Module JournalExportModule
                                           Optional ByVal PI_MiharaiFusen2 As Integer = 0) As Integer
 
         Dim rc As Integer = -255
-        Dim ErrCode As DatabaseDefinitions.Com01Err
+        Dim ErrCode As Com01Def.Com01Err
         Dim SQLStr As String
         Dim dsWF21 As DataSet = Nothing
 
@@ -125,7 +125,7 @@ Partial Module JournalExportModule
             SQLStr &= " INNER JOIN C81_YAYOI AS YSM ON "
             SQLStr &= "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Quotes are doubled so the company code stays inside the SQL literal.
-            SQLStr &= "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            SQLStr &= "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             ' Only master rows with TENKI_KBN 1 join. A DENKU_CD without one yields no rows.
             SQLStr &= "   YSM.TENKI_KBN = " & 1 & ") "
             SQLStr &= "WHERE "
@@ -181,11 +181,11 @@ Partial Module JournalExportModule
             '   弥生仕訳ワーク（車両）の読み込み
             '------------------------------------------------------
             dsWF21 = New DataSet
-            ErrCode = FkMain.gcnnMain.ExecuteAdapter(SQLStr, dsWF21, "")
-            If ErrCode <> DatabaseDefinitions.Com01Err.Suc Then
+            ErrCode = FK01.gcnnMain.ExecuteAdapter(SQLStr, dsWF21, "")
+            If ErrCode <> Com01Def.Com01Err.Ok Then
                 ' Inv returns 15 with an empty message. Any other failure keeps -255 and sets the
                 ' message.
-                If ErrCode = DatabaseDefinitions.Com01Err.Inv Then
+                If ErrCode = Com01Def.Com01Err.Inv Then
                     rc = 15
                     Exit Try
                 End If
@@ -208,7 +208,7 @@ Partial Module JournalExportModule
                     ' last row, or the group's last row is re-flagged. With an unpaid row, a
                     ' one-row group ends FIRST then LAST and is never ALONE.
                     If nLCnt > 0 Then
-                        If curMihaKin <> 0 AndAlso FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                        If curMihaKin <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             nIndex = nIndex + nIndexPlus
                             ReDim Preserve g_ShaSiwake(nIndex)
                             nLCnt = nLCnt + 1
@@ -294,7 +294,7 @@ Partial Module JournalExportModule
 
                     '消費税率の取得
                     Dim Idx As Integer = 0
-                    Idx = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "Q2", rwGrpKey.DEN_YMD)
+                    Idx = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "Q2", rwGrpKey.DEN_YMD)
 
                     ' Tax category is the master code plus the rate plus "%". For example, code
                     ' "A" with 10 gives "A10%". A blank code leaves only "10%", which becomes
@@ -332,7 +332,7 @@ Partial Module JournalExportModule
 
                     ' The rate depends only on DEN_YMD, so this returns the same value as for the
                     ' debit side.
-                    Idx = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "Q2", rwGrpKey.DEN_YMD)
+                    Idx = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "Q2", rwGrpKey.DEN_YMD)
                     .KASI_ZEIKBN = CStr(Drow("C81_KASI_ZEIKBN")).Trim & Idx & "%"
 
                     If .KASI_ZEIKBN = Idx & "%" Then
@@ -394,7 +394,7 @@ Partial Module JournalExportModule
             ' Same closing as at a group break, for the final group, which has no following row to
             ' trigger it.
             If nLCnt > 0 Then
-                If curMihaKin <> 0 AndAlso FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                If curMihaKin <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     nIndex = nIndex + nIndexPlus
                     ReDim Preserve g_ShaSiwake(nIndex)
                     nLCnt = nLCnt + 1

@@ -22,7 +22,7 @@ Partial Module JournalExportModule
         Delete_WF21_SIWAKE_XXX_All = -255
         Try
             Dim w_strSQL As String
-            Dim w_Com01Err As DatabaseDefinitions.Com01Err
+            Dim w_Com01Err As Com01Def.Com01Err
             '----------------------------------------------------------------
             ' エラーメッセージのクリア
             '----------------------------------------------------------------
@@ -42,14 +42,14 @@ Partial Module JournalExportModule
             Select Case w_Com01Err
                 ' A lock error gets its own message, naming the table, that it is in use from this
                 ' or another terminal.
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine & _
                                 "(弥生仕訳ワーク(売上))"
                     Exit Function
 
                 ' Ok moves on to the next table. Every code other than Ok and LockErr is reported
                 ' as a failed update.
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(売上)の更新に失敗しました。"
                     Exit Function
@@ -64,12 +64,12 @@ Partial Module JournalExportModule
             '----------------------------------------------------------------
             w_Com01Err = gcnnMain.RunSql(w_strSQL, 0)
             Select Case w_Com01Err
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine & _
                                 "(弥生仕訳ワーク(入金))"
                     Exit Function
 
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の更新に失敗しました。"
                     Exit Function
@@ -84,12 +84,12 @@ Partial Module JournalExportModule
             '----------------------------------------------------------------
             w_Com01Err = gcnnMain.RunSql(w_strSQL, 0)
             Select Case w_Com01Err
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine & _
                                 "(弥生仕訳ワーク(仕入))"
                     Exit Function
 
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(仕入)の更新に失敗しました。"
                     Exit Function
@@ -104,12 +104,12 @@ Partial Module JournalExportModule
             '----------------------------------------------------------------
             w_Com01Err = gcnnMain.RunSql(w_strSQL, 0)
             Select Case w_Com01Err
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine & _
                                 "(弥生仕訳ワーク(支払))"
                     Exit Function
 
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(支払)の更新に失敗しました。"
                     Exit Function
@@ -296,12 +296,12 @@ Partial Module JournalExportModule
     ' 備考            : 
     '---------------------------------------------------------------------------------------
     Private Function MakeWkData_Uri( _
-                        ByRef PI_frmSyori As ProcessingForm, _
+                        ByRef PI_frmSyori As FRM_COM09_001, _
                         ByRef PO_ErrMsg As String) As Integer
         ' Returns 0 on success, -100 when the user cancels, and -255 on any other failure, with
         ' PO_ErrMsg set.
         MakeWkData_Uri = -255
-        Dim w_Com01Err As DatabaseDefinitions.Com01Err
+        Dim w_Com01Err As Com01Def.Com01Err
         Dim w_strSQL As String
         Dim w_ds As DataSet = Nothing
         Dim w_dsKs As DataSet = Nothing
@@ -349,10 +349,10 @@ Partial Module JournalExportModule
                 ' that into -255.
                 w_Com01Err = gcnnMain.ExecuteAdapter(w_strSQL, w_ds, "")
                 Select Case w_Com01Err
-                    Case DatabaseDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                     ' Inv is not treated as a failure. Only codes other than Ok and Inv stop the
                     ' routine.
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "弥生仕訳ワーク(売上)の読み込みに失敗しました。"
                         Exit Function
@@ -426,8 +426,8 @@ Partial Module JournalExportModule
                 ' the Catch turns that into -255.
                 w_Com01Err = gcnnMain.ExecuteAdapter(w_strSQL, w_dsKs, "")
                 Select Case w_Com01Err
-                    Case DatabaseDefinitions.Com01Err.Ok
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "売上履歴データヘッダの読み込みに失敗しました。"
                         Exit Function
@@ -511,12 +511,12 @@ Partial Module JournalExportModule
     ' 備考            : 
     '---------------------------------------------------------------------------------------
     Private Function MakeWkData_Nyk( _
-                        ByRef PI_frmSyori As ProcessingForm, _
+                        ByRef PI_frmSyori As FRM_COM09_001, _
                         ByRef PO_ErrMsg As String) As Integer
         ' Same flow as MakeWkData_Uri on the receipt tables: black rows first, then two reversal
         ' passes only for unoutput slips with red/black on. Returns 0, -100 on cancel, or -255.
         MakeWkData_Nyk = -255
-        Dim w_Com01Err As DatabaseDefinitions.Com01Err
+        Dim w_Com01Err As Com01Def.Com01Err
         Dim w_strSQL As String
         Dim w_ds As DataSet = Nothing
         Dim w_dsKs As DataSet = Nothing
@@ -556,8 +556,8 @@ Partial Module JournalExportModule
                 w_ds = New DataSet
                 w_Com01Err = gcnnMain.ExecuteAdapter(w_strSQL, w_ds, "")
                 Select Case w_Com01Err
-                    Case DatabaseDefinitions.Com01Err.Ok
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "弥生仕訳ワーク(入金)の読み込みに失敗しました。"
                         Exit Function
@@ -622,8 +622,8 @@ Partial Module JournalExportModule
                 w_dsKs = New DataSet
                 w_Com01Err = gcnnMain.ExecuteAdapter(w_strSQL, w_dsKs, "")
                 Select Case w_Com01Err
-                    Case DatabaseDefinitions.Com01Err.Ok
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "入金履歴データヘッダの読み込みに失敗しました。"
                         Exit Function
@@ -700,11 +700,11 @@ Partial Module JournalExportModule
     ' 備考            : 
     '---------------------------------------------------------------------------------------
     Private Function MakeWkData_Sir( _
-                        ByRef PI_frmSyori As ProcessingForm, _
+                        ByRef PI_frmSyori As FRM_COM09_001, _
                         ByRef PO_ErrMsg As String) As Integer
         ' Same flow as MakeWkData_Uri on the purchase tables. Returns 0, -100 on cancel, or -255.
         MakeWkData_Sir = -255
-        Dim w_Com01Err As DatabaseDefinitions.Com01Err
+        Dim w_Com01Err As Com01Def.Com01Err
         Dim w_strSQL As String
         Dim w_ds As DataSet = Nothing
         Dim w_dsKs As DataSet = Nothing
@@ -744,8 +744,8 @@ Partial Module JournalExportModule
                 w_ds = New DataSet
                 w_Com01Err = gcnnMain.ExecuteAdapter(w_strSQL, w_ds, "")
                 Select Case w_Com01Err
-                    Case DatabaseDefinitions.Com01Err.Ok
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "弥生仕訳ワーク(仕入)の読み込みに失敗しました。"
                         Exit Function
@@ -809,8 +809,8 @@ Partial Module JournalExportModule
                 w_dsKs = New DataSet
                 w_Com01Err = gcnnMain.ExecuteAdapter(w_strSQL, w_dsKs, "")
                 Select Case w_Com01Err
-                    Case DatabaseDefinitions.Com01Err.Ok
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "仕入履歴データヘッダの読み込みに失敗しました。"
                         Exit Function

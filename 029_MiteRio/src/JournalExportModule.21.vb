@@ -7,7 +7,7 @@ Partial Module JournalExportModule
     '   弥生仕訳ワーク（買掛当期）読込処理（出金伝票出力時の買掛当期転記）
     '--------------------------------------------------------------------
     Private Function ReadWkData_Sha_3_ToriskGrp(
-                ByRef PI_frmSyori As ProcessingForm,
+                ByRef PI_frmSyori As FRM_COM09_001,
                 ByVal PI_IsAkaTenki As Boolean,
                 ByRef PO_ErrMsg As String,
                 Optional ByVal PI_MiharaiKariKmk As String = "",
@@ -20,7 +20,7 @@ Partial Module JournalExportModule
         ' and stays -255 with PO_ErrMsg set on any other failure.
         ReadWkData_Sha_3_ToriskGrp = -255
 
-        Dim ADP As DatabaseDefinitions.Com01Err
+        Dim ADP As Com01Def.Com01Err
         Dim SQL As String
         Dim dsTmp1 As DataSet = Nothing
 
@@ -154,8 +154,8 @@ Partial Module JournalExportModule
 
             dsTmp1 = New DataSet
             ADP = gcnnMain.ExecuteAdapter(SQL, dsTmp1, "")
-            If ADP <> DatabaseDefinitions.Com01Err.Nml Then
-                If ADP = DatabaseDefinitions.Com01Err.Inv Then     'テーブル未作成
+            If ADP <> Com01Def.Com01Err.Ok Then
+                If ADP = Com01Def.Com01Err.Inv Then     'テーブル未作成
                     ReadWkData_Sha_3_ToriskGrp = 15
                 Else
                     PO_ErrMsg = "弥生仕訳ワーク(支払)の読み込みに失敗しました。"

@@ -14,7 +14,7 @@ Partial Module JournalExportModule
 #Region "弥生月次仕訳ワーク(支払)読み込み"
 
     'URIJU-483 VSNET#7330対応 Add Start ----------
-    Private Function ReadWkData_Sha_4_Gokei(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Sha_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001,
                                              ByVal PI_IsAkaTenki As Boolean,
                                              ByRef PO_ErrMsg As String,
                                              Optional ByVal PI_MiharaiKariKmk As String = "",
@@ -26,7 +26,7 @@ Partial Module JournalExportModule
         ' or any exception leaves -255 with PO_ErrMsg set.
         Dim lngRet As Integer = -255
 
-        Dim sqlRet As DatabaseDefinitions.Com01Err
+        Dim sqlRet As Com01Def.Com01Err
         Dim rdds As System.Data.DataSet = Nothing
 
         ' Rows are appended after what g_ShaSiwake already holds, so it must be allocated before
@@ -55,7 +55,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " (" 'WF21_SIWAKE_SHAをC81と組み合わせたSELECT
 
             strSQL = strSQL & "SELECT "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then                                'URI課題対応(2012/04/27)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                                'URI課題対応(2012/04/27)
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "
             Else
                 ' Without department split, a blank column still exists under this name so reads
@@ -112,7 +112,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' string literal.
-            strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "      'URI課題対応#16963 2014/11/17 add
+            strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "      'URI課題対応#16963 2014/11/17 add
             strSQL = strSQL & "   YSM.TENKI_KBN = " & CType(4, String) & ") "
 
             strSQL = strSQL & "WHERE "
@@ -125,7 +125,7 @@ Partial Module JournalExportModule
             End If
 
             strSQL = strSQL & "GROUP BY "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then                                 'URI課題対応(2012/04/27)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                                 'URI課題対応(2012/04/27)
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "
             End If
             strSQL = strSQL & " SW.DENKU_CD, "
@@ -160,7 +160,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " NOT (WK.KIN = 0 AND WK.ZEIOFF = 0 AND WK.ZEI = 0) "
 
             strSQL = strSQL & "ORDER BY "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then                                  'URI課題対応(2012/04/27)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                                  'URI課題対応(2012/04/27)
                 strSQL = strSQL & " WK.M28_YAYOI_BMN, WK.KARI_KMK, WK.DENKU_CD "
             Else
                 strSQL = strSQL & " WK.KARI_KMK, WK.DENKU_CD "
@@ -168,11 +168,11 @@ Partial Module JournalExportModule
 
             'SQL実行
             rdds = New System.Data.DataSet()
-            sqlRet = FkMain.gcnnMain.ExecuteAdapter(strSQL, rdds, "")
+            sqlRet = FK01.gcnnMain.ExecuteAdapter(strSQL, rdds, "")
 
             ' Inv returns 15 with an empty message; any other nonzero result returns -255 with a
             ' message.
-            If sqlRet = DatabaseDefinitions.Com01Err.Inv Then
+            If sqlRet = Com01Def.Com01Err.Inv Then
                 lngRet = 15
                 Exit Try
             ElseIf sqlRet <> 0 Then
@@ -198,7 +198,7 @@ Partial Module JournalExportModule
 
                         ' An unpaid closing line is added only when the group's summed MIHA_KIN is
                         ' nonzero and the unpaid option is on.
-                        If ichgdMiharaiDen <> 0 AndAlso FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                        If ichgdMiharaiDen <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             ReDim Preserve g_ShaSiwake(IchgSiwakeCnt + 1)
                             ichgDetailCnt += 1
                             SetMiharaiSiwake_Sha_4_Gokei(g_ShaSiwake(IchgSiwakeCnt + 1), tGrpKey_M, PI_MiharaiKariKmk, "", PI_MiharaiKasiKmk, "", PI_MiharaiFusen1, PI_MiharaiFusen2, ichgdMiharaiDen)
@@ -228,7 +228,7 @@ Partial Module JournalExportModule
                     If g_nSyutuKjn = 0 Then
                         tGrpKey_M.DEN_YMD = VoucherDateTo.Trim
                     Else
-                        tGrpKey_M.DEN_YMD = DateConversion.Com06_99toDD(VoucherDateFrom.Trim)
+                        tGrpKey_M.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
 
                     tGrpKey_M.TORISK_CD = ""
@@ -285,7 +285,7 @@ Partial Module JournalExportModule
                     End If
 
                     '借方部門
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then                          'URI課題対応(2012/04/27)
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                          'URI課題対応(2012/04/27)
                         ' Flag 1 takes the group's department; otherwise the fixed department set
                         ' in C81 is used.
                         If CInt(drRow.Item("C81_KARI_BMN_FL")) = 1 Then
@@ -301,7 +301,7 @@ Partial Module JournalExportModule
                     Dim zeirit As Integer = 0
                     ' The rate is looked up by the group's voucher date, so all rows of a group
                     ' share one rate; category "A" with rate 10 gives "A10%".
-                    zeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "Q2", tGrpKey_M.DEN_YMD)
+                    zeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "Q2", tGrpKey_M.DEN_YMD)
                     .KARI_ZEIKBN = CType(drRow.Item("C81_KARI_ZEIKBN"), String).Trim & zeirit & "%"
                     ' A blank category leaves only the rate text, for example "10%", which is
                     ' replaced by 対象外.
@@ -326,7 +326,7 @@ Partial Module JournalExportModule
                     End If
 
                     '貸方部門
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then                          'URI課題対応(2012/04/27)
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                          'URI課題対応(2012/04/27)
                         If CInt(drRow.Item("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(tGrpKey_M.BUKA_YAYOI_BMN)  '2010.12.16 update
                         Else
@@ -337,7 +337,7 @@ Partial Module JournalExportModule
                     End If
 
                     '貸方税区分
-                    zeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "Q2", tGrpKey_M.DEN_YMD)
+                    zeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "Q2", tGrpKey_M.DEN_YMD)
                     .KASI_ZEIKBN = CType(drRow.Item("C81_KASI_ZEIKBN"), String).Trim & zeirit & "%"
                     If (.KASI_ZEIKBN = zeirit & "%") Then
                         .KASI_ZEIKBN = "対象外"
@@ -357,7 +357,7 @@ Partial Module JournalExportModule
                         If g_nSyutuKjn = 0 Then
                             .TEKIYOU = CType(Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4), String) & " " & CType(drRow.Item("DENKU_RM"), String).Trim
                         Else
-                            .TEKIYOU = CType(Right(DateConversion.Com06_99toDD(VoucherDateFrom), 4), String) & " " & CType(drRow.Item("DENKU_RM"), String).Trim
+                            .TEKIYOU = CType(Right(Com06.Com06_99toDD(VoucherDateFrom), 4), String) & " " & CType(drRow.Item("DENKU_RM"), String).Trim
                         End If
                     End If
 
@@ -419,7 +419,7 @@ Partial Module JournalExportModule
             ' rows read nothing is appended.
             If ichgDetailCnt > 0 Then
 
-                If ichgdMiharaiDen <> 0 AndAlso FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                If ichgdMiharaiDen <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     ReDim Preserve g_ShaSiwake(IchgSiwakeCnt + 1)
                     ichgDetailCnt += 1
                     SetMiharaiSiwake_Sha_4_Gokei(g_ShaSiwake(IchgSiwakeCnt + 1), tGrpKey_M, PI_MiharaiKariKmk, "", PI_MiharaiKasiKmk, "", PI_MiharaiFusen1, PI_MiharaiFusen2, ichgdMiharaiDen)
@@ -577,10 +577,10 @@ Partial Module JournalExportModule
     ''' gives "課税売上外8%（軽）".
     ''' </summary>
     Private Function GetKasiZeiKbn(ByVal PI_TenkiKbn As genmTenkiKbn, _
-                                   ByVal PI_TaxProcFl As FkDefs.genmTaxProcFl, _
-                                   ByVal PI_ZeiritKbn As FkDefs.genmZeiRitKbn, _
+                                   ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+                                   ByVal PI_ZeiritKbn As FKDef.genmZeiRitKbn, _
                                    ByVal PI_Zeirit As Integer, _
-                                   ByVal PI_ZeidenFl As FkDefs.genmZeidenFl, _
+                                   ByVal PI_ZeidenFl As FKDef.genmZeidenFl, _
                                    ByVal PI_IsGyakuSiwake As Boolean) As String 'URI課題対応(2012/06/22)
         Dim strTgt As String = ""
 
@@ -589,13 +589,13 @@ Partial Module JournalExportModule
 
                 Select Case PI_TaxProcFl
 
-                    Case FkDefs.genmTaxProcFl.SeiqSoto
+                    Case FKDef.genmTaxProcFl.SeiqSoto
 
                         ' With line-level tax calculation, taxed non-ZeiLine rows get the 内
                         ' labels; otherwise they get the 別 labels.
-                        If FkMain.gunyZEI_SANSYUTU = FkDefs.genmZeiSansyutu.Gyou Then
-                            If PI_ZeidenFl = FkDefs.genmZeidenFl.ZeiLine Then
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                        If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     strTgt = "課税売上内" & PI_Zeirit & "%（軽）"
                                 Else
                                     strTgt = "課税売上内" & PI_Zeirit & "%"
@@ -605,7 +605,7 @@ Partial Module JournalExportModule
                                     If PI_Zeirit = 0 Then
                                         strTgt = "非課売返"
                                     Else
-                                        If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                        If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                             strTgt = "課税売返内" & PI_Zeirit & "%（軽）"
                                         Else
                                             strTgt = "課税売返内" & PI_Zeirit & "%"
@@ -615,7 +615,7 @@ Partial Module JournalExportModule
                                     If PI_Zeirit = 0 Then
                                         strTgt = "非課売上"
                                     Else
-                                        If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                        If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                             strTgt = "課税売上内" & PI_Zeirit & "%（軽）"
                                         Else
                                             strTgt = "課税売上内" & PI_Zeirit & "%"
@@ -624,8 +624,8 @@ Partial Module JournalExportModule
                                 End If
                             End If
                         Else
-                            If PI_ZeidenFl = FkDefs.genmZeidenFl.ZeiLine Then
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     strTgt = "課税売上内" & PI_Zeirit & "%（軽）"
                                 Else
                                     strTgt = "課税売上内" & PI_Zeirit & "%"
@@ -635,7 +635,7 @@ Partial Module JournalExportModule
                                     If PI_Zeirit = 0 Then
                                         strTgt = "非課売返"
                                     Else
-                                        If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                        If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                             strTgt = C_URI_ZEIKBN_SEIQ_REV_KAZEI & PI_Zeirit & "%（軽）"
                                         Else
                                             strTgt = C_URI_ZEIKBN_SEIQ_REV_KAZEI & PI_Zeirit & "%"
@@ -645,7 +645,7 @@ Partial Module JournalExportModule
                                     If PI_Zeirit = 0 Then
                                         strTgt = "非課売上"
                                     Else
-                                        If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                        If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                             strTgt = C_URI_ZEIKBN_SEIQ_NRM_KAZEI & PI_Zeirit & "%（軽）"
                                         Else
                                             strTgt = C_URI_ZEIKBN_SEIQ_NRM_KAZEI & PI_Zeirit & "%"
@@ -656,13 +656,13 @@ Partial Module JournalExportModule
                         End If
 
 
-                    Case FkDefs.genmTaxProcFl.DenSoto, FkDefs.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
 
                         If PI_IsGyakuSiwake = True Then
                             If PI_Zeirit = 0 Then
                                 strTgt = "非課売返"
                             Else
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     strTgt = C_URI_ZEIKBN_DEN_OUT_REV_KAZEI & PI_Zeirit & "%（軽）"
                                 Else
                                     strTgt = C_URI_ZEIKBN_DEN_OUT_REV_KAZEI & PI_Zeirit & "%"
@@ -672,19 +672,19 @@ Partial Module JournalExportModule
                             If PI_Zeirit = 0 Then
                                 strTgt = "非課売上"
                             Else
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     strTgt = C_URI_ZEIKBN_DEN_OUT_NRM_KAZEI & PI_Zeirit & "%（軽）"
                                 Else
                                     strTgt = C_URI_ZEIKBN_DEN_OUT_NRM_KAZEI & PI_Zeirit & "%"
                                 End If
                             End If
                         End If
-                    Case FkDefs.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenUti
                         If PI_IsGyakuSiwake = True Then
                             If PI_Zeirit = 0 Then
                                 strTgt = "非課売返"
                             Else
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     strTgt = "課税売返内" & PI_Zeirit & "%（軽）"
                                 Else
                                     strTgt = "課税売返内" & PI_Zeirit & "%"
@@ -694,7 +694,7 @@ Partial Module JournalExportModule
                             If PI_Zeirit = 0 Then
                                 strTgt = "非課売上"
                             Else
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     strTgt = "課税売上内" & PI_Zeirit & "%（軽）"
                                 Else
                                     strTgt = "課税売上内" & PI_Zeirit & "%"
@@ -714,8 +714,8 @@ Partial Module JournalExportModule
             ' Other transfer kinds ignore PI_TaxProcFl.
             Case Else
 
-                If PI_ZeidenFl = FkDefs.genmZeidenFl.ZeiLine Then
-                    If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
+                    If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                         strTgt = "課税売上内" & PI_Zeirit & "%（軽）"
                     Else
                         strTgt = "課税売上内" & PI_Zeirit & "%"
@@ -725,7 +725,7 @@ Partial Module JournalExportModule
                         If PI_Zeirit = 0 Then
                             strTgt = "非課売返"
                         Else
-                            If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                            If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                 strTgt = "課税売返内" & PI_Zeirit & "%（軽）"
                             Else
                                 strTgt = "課税売返内" & PI_Zeirit & "%"
@@ -735,7 +735,7 @@ Partial Module JournalExportModule
                         If PI_Zeirit = 0 Then
                             strTgt = "非課売上"
                         Else
-                            If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                            If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                 strTgt = "課税売上内" & PI_Zeirit & "%（軽）"
                             Else
                                 strTgt = "課税売上内" & PI_Zeirit & "%"

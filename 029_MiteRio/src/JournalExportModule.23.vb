@@ -17,10 +17,10 @@ Partial Module JournalExportModule
     ''' 仕入科目の貸方、売上科目の借方で呼び出す税区分文字列を取得する
     ''' </summary>
     Private Function GetKariZeiKbn(ByVal PI_TenkiKbn As genmTenkiKbn,
-                                   ByVal PI_TaxProcFl As FkDefs.genmTaxProcFl,
-                                   ByVal PI_ZeiritKbn As FkDefs.genmZeiRitKbn,
+                                   ByVal PI_TaxProcFl As FKDef.genmTaxProcFl,
+                                   ByVal PI_ZeiritKbn As FKDef.genmZeiRitKbn,
                                    ByVal PI_Zeirit As Integer,
-                                   ByVal PI_ZeidenFl As FkDefs.genmZeidenFl,
+                                   ByVal PI_ZeidenFl As FKDef.genmZeidenFl,
                                    ByVal PI_IsGyakuSiwake As Boolean) As String
 
         Dim sRet As String = ""
@@ -29,16 +29,16 @@ Partial Module JournalExportModule
         ' Every other kind uses the plain 内 labels below.
         If PI_TenkiKbn = genmTenkiKbn.Denpyo OrElse PI_TenkiKbn = genmTenkiKbn.ToriskGrp Then
             Select Case PI_TaxProcFl
-                Case FkDefs.genmTaxProcFl.SeiqSoto
+                Case FKDef.genmTaxProcFl.SeiqSoto
                     ' Under invoice-level exclusive tax, only line-level tax calculation uses
                     ' the 内 labels. Otherwise non-tax lines get the 別 labels.
-                    If FkMain.gunyZEI_SANSYUTU = FkDefs.genmZeiSansyutu.Gyou Then
+                    If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
                         ' Tax lines ignore both the reversal flag and the zero-rate check, so
                         ' a tax line at rate 0 gives 課対仕入内0%.
-                        If PI_ZeidenFl = FkDefs.genmZeidenFl.ZeiLine Then
+                        If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                             ' Example: rate 8 with Keigen gives 課対仕入内8%（軽）, and rate 10
                             ' without it gives 課対仕入内10%.
-                            If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                            If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                 sRet = "課対仕入内" & CStr(PI_Zeirit) & "%（軽）"
                             Else
                                 sRet = "課対仕入内" & CStr(PI_Zeirit) & "%"
@@ -49,7 +49,7 @@ Partial Module JournalExportModule
                                 If PI_Zeirit = 0 Then
                                     sRet = "対象外"
                                 Else
-                                    If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                    If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                         sRet = "課対仕返内" & CStr(PI_Zeirit) & "%（軽）"
                                     Else
                                         sRet = "課対仕返内" & CStr(PI_Zeirit) & "%"
@@ -59,7 +59,7 @@ Partial Module JournalExportModule
                                 If PI_Zeirit = 0 Then
                                     sRet = "対象外"
                                 Else
-                                    If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                    If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                         sRet = "課対仕入内" & CStr(PI_Zeirit) & "%（軽）"
                                     Else
                                         sRet = "課対仕入内" & CStr(PI_Zeirit) & "%"
@@ -68,8 +68,8 @@ Partial Module JournalExportModule
                             End If
                         End If
                     Else
-                        If PI_ZeidenFl = FkDefs.genmZeidenFl.ZeiLine Then
-                            If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                        If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
+                            If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                 sRet = "課対仕入内" & CStr(PI_Zeirit) & "%（軽）"
                             Else
                                 sRet = "課対仕入内" & CStr(PI_Zeirit) & "%"
@@ -79,7 +79,7 @@ Partial Module JournalExportModule
                                 If PI_Zeirit = 0 Then
                                     sRet = "対象外"
                                 Else
-                                    If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                    If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                         sRet = C_SIR_ZEIKBN_SIHA_REV_KAZEI & CStr(PI_Zeirit) & "%（軽）"
                                     Else
                                         sRet = C_SIR_ZEIKBN_SIHA_REV_KAZEI & CStr(PI_Zeirit) & "%"
@@ -89,7 +89,7 @@ Partial Module JournalExportModule
                                 If PI_Zeirit = 0 Then
                                     sRet = "対象外"
                                 Else
-                                    If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                    If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                         sRet = C_SIR_ZEIKBN_SIHA_NRM_KAZEI & CStr(PI_Zeirit) & "%（軽）"
                                     Else
                                         sRet = C_SIR_ZEIKBN_SIHA_NRM_KAZEI & CStr(PI_Zeirit) & "%"
@@ -99,9 +99,9 @@ Partial Module JournalExportModule
                         End If
                     End If
                 ' Slip and line exclusive tax give the 外 labels to non-tax lines.
-                Case FkDefs.genmTaxProcFl.DenSoto, FkDefs.genmTaxProcFl.DenMeisaiSoto
-                    If PI_ZeidenFl = FkDefs.genmZeidenFl.ZeiLine Then
-                        If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
+                    If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
+                        If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                             sRet = "課対仕入内" & CStr(PI_Zeirit) & "%（軽）"
                         Else
                             sRet = "課対仕入内" & CStr(PI_Zeirit) & "%"
@@ -111,7 +111,7 @@ Partial Module JournalExportModule
                             If PI_Zeirit = 0 Then
                                 sRet = "対象外"
                             Else
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     sRet = C_SIR_ZEIKBN_DEN_OUT_REV_KAZEI & CStr(PI_Zeirit) & "%（軽）"
                                 Else
                                     sRet = C_SIR_ZEIKBN_DEN_OUT_REV_KAZEI & CStr(PI_Zeirit) & "%"
@@ -121,7 +121,7 @@ Partial Module JournalExportModule
                             If PI_Zeirit = 0 Then
                                 sRet = "対象外"
                             Else
-                                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                     sRet = C_SIR_ZEIKBN_DEN_OUT_NRM_KAZEI & CStr(PI_Zeirit) & "%（軽）"
                                 Else
                                     sRet = C_SIR_ZEIKBN_DEN_OUT_NRM_KAZEI & CStr(PI_Zeirit) & "%"
@@ -131,12 +131,12 @@ Partial Module JournalExportModule
                     End If
                 ' Tax-inclusive slips do not check ZeidenFl; every non-zero rate gets a 内
                 ' label.
-                Case FkDefs.genmTaxProcFl.DenUti
+                Case FKDef.genmTaxProcFl.DenUti
                     If PI_IsGyakuSiwake Then
                         If PI_Zeirit = 0 Then
                             sRet = "対象外"
                         Else
-                            If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                            If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                 sRet = "課対仕返内" & CStr(PI_Zeirit) & "%（軽）"
                             Else
                                 sRet = "課対仕返内" & CStr(PI_Zeirit) & "%"
@@ -147,7 +147,7 @@ Partial Module JournalExportModule
                         If PI_Zeirit = 0 Then
                             sRet = "対象外"
                         Else
-                            If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                            If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                                 sRet = "課対仕入内" & CStr(PI_Zeirit) & "%（軽）"
                             Else
                                 sRet = "課対仕入内" & CStr(PI_Zeirit) & "%"
@@ -165,8 +165,8 @@ Partial Module JournalExportModule
                     End If
             End Select
         Else
-            If PI_ZeidenFl = FkDefs.genmZeidenFl.ZeiLine Then
-                If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
+                If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                     sRet = "課対仕入内" & CStr(PI_Zeirit) & "%（軽）"
                 Else
                     sRet = "課対仕入内" & CStr(PI_Zeirit) & "%"
@@ -176,7 +176,7 @@ Partial Module JournalExportModule
                     If PI_Zeirit = 0 Then
                         sRet = "対象外"
                     Else
-                        If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                        If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                             sRet = "課対仕返内" & CStr(PI_Zeirit) & "%（軽）"
                         Else
                             sRet = "課対仕返内" & CStr(PI_Zeirit) & "%"
@@ -186,7 +186,7 @@ Partial Module JournalExportModule
                     If PI_Zeirit = 0 Then
                         sRet = "対象外"
                     Else
-                        If PI_ZeiritKbn = FkDefs.genmZeiRitKbn.Keigen Then
+                        If PI_ZeiritKbn = FKDef.genmZeiRitKbn.Keigen Then
                             sRet = "課対仕入内" & CStr(PI_Zeirit) & "%（軽）"
                         Else
                             sRet = "課対仕入内" & CStr(PI_Zeirit) & "%"
@@ -443,7 +443,7 @@ Partial Module JournalExportModule
                 For i As Integer = 1 To g_UriSiwake.Length - 1
                     ' If a closing date cannot be computed, the whole split stops. Groups
                     ' filled up to this row are left in g_SiwakeByKessan.
-                    If FkMain.FK01_CalcKessanYmd(g_UriSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
+                    If FK01.FK01_CalcKessanYmd(g_UriSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_UriSiwake(i).DENPYO_YMD & "）"
                         Return C_ERROR
                     End If
@@ -465,7 +465,7 @@ Partial Module JournalExportModule
             '入金
             If g_nNykTenkiKbn <> genmTenkiKbn.NashiAri Then
                 For i As Integer = 1 To g_NykSiwake.Length - 1
-                    If FkMain.FK01_CalcKessanYmd(g_NykSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
+                    If FK01.FK01_CalcKessanYmd(g_NykSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_NykSiwake(i).DENPYO_YMD & "）"
                         Return C_ERROR
                     End If
@@ -485,7 +485,7 @@ Partial Module JournalExportModule
             '仕入
             If g_nSirTenkiKbn <> genmTenkiKbn.NashiAri Then
                 For i As Integer = 1 To g_SirSiwake.Length - 1
-                    If FkMain.FK01_CalcKessanYmd(g_SirSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
+                    If FK01.FK01_CalcKessanYmd(g_SirSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_SirSiwake(i).DENPYO_YMD & "）"
                         Return C_ERROR
                     End If
@@ -505,7 +505,7 @@ Partial Module JournalExportModule
             '仮払仮受 2015/01/09
             If g_nShaTenkiKbn <> genmTenkiKbn.NashiAri Then
                 For i As Integer = 1 To g_ShaSiwake.Length - 1
-                    If FkMain.FK01_CalcKessanYmd(g_ShaSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
+                    If FK01.FK01_CalcKessanYmd(g_ShaSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_ShaSiwake(i).DENPYO_YMD & "）"
                         Return C_ERROR
                     End If
@@ -579,7 +579,7 @@ Partial Module JournalExportModule
                         Dim sFile As String = ""
                         Dim nDotPos As Integer = 0
 
-                        If PathUtilities.Com05_PathSeparate(g_sSiwakeTxt_FullPath, sDir, sFile) <> C_OK Then
+                        If Com05.Com05_PathSeparate(g_sSiwakeTxt_FullPath, sDir, sFile) <> C_OK Then
                             PO_ErrMsg = "フルパス文字列の分割に失敗しました。" & vbCrLf &
                                         "（フルパス＝" & g_sSiwakeTxt_FullPath & "）"
                         End If
@@ -596,7 +596,7 @@ Partial Module JournalExportModule
                             g_SiwakeByKessan(PO_KessanIdx).FullPath =
                                 g_sSiwakeTxt_FullPath & "_" & CStr(PO_KessanIdx)
                         Else
-                            PathUtilities.Com05_PathBuild(sDir,
+                            Com05.Com05_PathBuild(sDir,
                                             Left(sFile, nDotPos - 1) & "_" &
                                                 CStr(PO_KessanIdx) &
                                                 Right(sFile, sFile.Length - nDotPos + 1),
@@ -621,7 +621,7 @@ Partial Module JournalExportModule
     ''' <summary>
     ''' 売上用Dataを更新する
     ''' </summary>
-    Private Function Update_D11_URI_HD_All(ByRef PI_frmSyori As ProcessingForm,
+    Private Function Update_D11_URI_HD_All(ByRef PI_frmSyori As FRM_COM09_001,
                                             ByRef PO_ErrMsg As String) As Integer
 
         Update_D11_URI_HD_All = C_ERROR
@@ -630,7 +630,7 @@ Partial Module JournalExportModule
 
             PO_ErrMsg = ""
 
-            Dim ErrCode As DatabaseDefinitions.Com01Err
+            Dim ErrCode As Com01Def.Com01Err
             Dim sSql As String
 
             sSql = ""
@@ -645,7 +645,7 @@ Partial Module JournalExportModule
             sSql = sSql & " INNER JOIN WF21_SIWAKE_URI AS SW ON "
             ' Single quotes in the company code are doubled so that it stays one SQL string
             ' literal.
-            sSql = sSql & "  (UH.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            sSql = sSql & "  (UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             sSql = sSql & "   UH.DATA_NO = SW.DATA_NO AND "
             sSql = sSql & "   UH.MNT_YMD = SW.MNT_YMD) "
             sSql = sSql & "WHERE"
@@ -654,17 +654,17 @@ Partial Module JournalExportModule
                             CInt(FKCom.Tensofl.Toroku) & ", " &
                             2 & ") AND "
             sSql = sSql & " SW.KEIJO_FL = " & CInt(FKCom.Datasakuseikbn.SiwakeFuka) & " AND "
-            sSql = sSql & " UH.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            sSql = sSql & " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            ErrCode = FkMain.gcnnMain.RunSql(sSql, 0)
+            ErrCode = FK01.gcnnMain.RunSql(sSql, 0)
 
             ' A lock error gets its own message, because the headers are in use by processing
             ' on another terminal or on this one.
-            If ErrCode = DatabaseDefinitions.Com01Err.LockErr Then
+            If ErrCode = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                             "(売上データヘッダ)"
                 Exit Function
-            ElseIf ErrCode <> DatabaseDefinitions.Com01Err.Success Then
+            ElseIf ErrCode <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "売上データヘッダの更新に失敗しました。"
                 Exit Function
             End If

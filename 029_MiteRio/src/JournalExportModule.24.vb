@@ -17,11 +17,11 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Private Function Update_DR11_URI_HD_LOG_All(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_DR11_URI_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                                 ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         ' Starts at -255 so that every early exit and any caught exception return a nonzero
@@ -59,11 +59,11 @@ Partial Module JournalExportModule
             Select Case rtn
                 ' A lock error gets its own message because the same rows may be busy in another
                 ' session or in this one. The return stays -255.
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(売上履歴データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "売上履歴データヘッダの更新に失敗しました。"
                     Exit Function
@@ -96,11 +96,11 @@ Partial Module JournalExportModule
     '*                全解除
     '*
     '********************************************************************************
-    Private Function Update_D11_URI_HD_All_Off(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_D11_URI_HD_All_Off(ByRef PI_frmSyori As FRM_COM09_001, _
                                                ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         ' As in the other functions, -255 remains on lock errors, other errors and exceptions.
@@ -136,11 +136,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(売上データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "売上データヘッダの更新に失敗しました。"
                     Exit Function
@@ -168,11 +168,11 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Private Function Update_D71_NYUKN_HD_All(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_D71_NYUKN_HD_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                              ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         Update_D71_NYUKN_HD_All = -255
@@ -202,11 +202,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(入金データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "入金データヘッダの更新に失敗しました。"
                     Exit Function
@@ -234,11 +234,11 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Private Function Update_DR71_NYUKN_HD_LOG_All(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_DR71_NYUKN_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                                   ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         Update_DR71_NYUKN_HD_LOG_All = -255
@@ -266,11 +266,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(入金履歴データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "入金履歴データヘッダの更新に失敗しました。"
                     Exit Function
@@ -298,11 +298,11 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Private Function Update_D31_SIR_HD_All(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_D31_SIR_HD_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                            ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         Update_D31_SIR_HD_All = -255
@@ -331,11 +331,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(仕入データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入データヘッダの更新に失敗しました。"
                     Exit Function
@@ -363,11 +363,11 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Private Function Update_DR31_SIR_HD_LOG_All(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_DR31_SIR_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                                 ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         Update_DR31_SIR_HD_LOG_All = -255
@@ -395,11 +395,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(仕入履歴データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入履歴データヘッダの更新に失敗しました。"
                     Exit Function
@@ -428,11 +428,11 @@ Partial Module JournalExportModule
     '*                全解除
     '*
     '********************************************************************************
-    Private Function Update_D31_SIR_HD_All_Off(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_D31_SIR_HD_All_Off(ByRef PI_frmSyori As FRM_COM09_001, _
                                                ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         Update_D31_SIR_HD_All_Off = -255
@@ -463,11 +463,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(仕入データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入データヘッダの更新に失敗しました。"
                     Exit Function
@@ -495,11 +495,11 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Private Function Update_D81_SHA_HD_All(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_D81_SHA_HD_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                            ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         Update_D81_SHA_HD_All = -255
@@ -526,11 +526,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(支払データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "支払データヘッダの更新に失敗しました。"
                     Exit Function
@@ -558,11 +558,11 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Private Function Update_DR81_SHA_HD_LOG_All(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function Update_DR81_SHA_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                                 ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         Update_DR81_SHA_HD_LOG_All = -255
@@ -588,11 +588,11 @@ Partial Module JournalExportModule
 
             rtn = gcnnMain.RunSql(sSql, nCount)
             Select Case rtn
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                               & vbNewLine & "(支払履歴データヘッダ)"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "支払履歴データヘッダの更新に失敗しました。"
                     Exit Function
@@ -625,12 +625,12 @@ Partial Module JournalExportModule
     '*  備      考 :
     '*
     '********************************************************************************
-    Public Function Insert_C33_KOUSIN(ByRef PI_frmSyori As ProcessingForm, _
+    Public Function Insert_C33_KOUSIN(ByRef PI_frmSyori As FRM_COM09_001, _
                                       ByVal PI_UpdateYmd As String, _
                                       ByRef PO_ErrMsg As String _
     ) As Integer
         Dim sSql As String
-        Dim rtn As DatabaseDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim nCount As Integer
 
         ' Returns 0 only after a normal end of the insert. A duplicate key, a lock error, any
@@ -703,15 +703,15 @@ Partial Module JournalExportModule
             Select Case rtn
                 ' The duplicate-key case names the company code and timestamp in the message so
                 ' the user can see which run record already exists.
-                Case DatabaseDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" _
                               & vbNewLine & "(仕訳作成更新履歴　会社コード[" & gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" _
                               & vbNewLine & "(仕訳作成更新履歴　会社コード[" & gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
                     Exit Function
-                Case DatabaseDefinitions.Com01Err.NomalEnd
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕訳作成更新履歴の追加に失敗しました。" _
                               & vbNewLine & "(仕訳作成更新履歴　会社コード[" & gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"

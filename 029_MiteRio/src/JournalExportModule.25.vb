@@ -43,7 +43,7 @@ Partial Module JournalExportModule
         Public TEKI_NM1 As String             '摘要１
         Public TEKI_NM2 As String             '摘要２
         Public TORISK_CD As String             '取引先CD
-        Public TAX_PROC_FL As FkDefs.genmTaxProcFl  '税処理区分
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl  '税処理区分
         Public TORISK_YAYOI_HJO As String             '補助(取引先)
         Public BUKA_YAYOI_BMN As String             '部門(部課)
     End Structure
@@ -101,7 +101,7 @@ Partial Module JournalExportModule
     '======================================================================
     '   機能:仕訳データを作成する
     '======================================================================
-    Private Function MakeSiwakeTxt(ByRef PI_frmSyori As ProcessingForm, ByVal PI_SyoriTime As String, ByVal PI_NeedTxtHeader As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeSiwakeTxt(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_SyoriTime As String, ByVal PI_NeedTxtHeader As Boolean, ByRef PO_ErrMsg As String) As Integer
         ' -255 is returned when an exception is caught or a header or line builder fails; 0 means
         ' every file was written, and -100 means the user cancelled.
         MakeSiwakeTxt = -255
@@ -210,9 +210,9 @@ EndProc:
                 sComment &= "締日"
             End If
             sComment &= Space(1)
-            sComment &= DateConversion.ToYMDFormat(VoucherDateFrom, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD)
+            sComment &= Com06.ToYMDFormat(VoucherDateFrom, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             sComment &= Space(1)
-            sComment &= DateConversion.ToYMDFormat(VoucherDateTo, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD)
+            sComment &= Com06.ToYMDFormat(VoucherDateTo, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             sComment &= Space(1) & "売上="
             Dim sFukuNm As String
             If g_bUriFukugou Then
@@ -296,14 +296,14 @@ EndProc:
             PO_OneLine &= ",""1"""
             PO_OneLine &= ",""ふくろう販売"""
             PO_OneLine &= ",""1.01"""
-            PO_OneLine &= ",""" & FkMain.gstrKaiMei & """"
+            PO_OneLine &= ",""" & FK01.gstrKaiMei & """"
             PO_OneLine &= ",""" & sComment & """"
-            PO_OneLine &= ",""" & DateConversion.ToYMDFormat(VoucherDateFrom, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD) & """"
-            PO_OneLine &= ",""" & DateConversion.ToYMDFormat(VoucherDateTo, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD) & """"
+            PO_OneLine &= ",""" & Com06.ToYMDFormat(VoucherDateFrom, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & """"
+            PO_OneLine &= ",""" & Com06.ToYMDFormat(VoucherDateTo, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & """"
             ' InvariantInfo keeps "/" and ":" literal. Under the current culture these format
             ' characters are replaced by its own separators.
-            PO_OneLine &= ",""" & DateConversion.Com06_ToDate(PI_SyoriTime, DateConversion.DATESTR_TYPE.ALL).ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & """"
-            PO_OneLine &= ",""" & DateConversion.Com06_ToDate(PI_SyoriTime, DateConversion.DATESTR_TYPE.ALL).ToString("HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & """"
+            PO_OneLine &= ",""" & Com06.Com06_ToDate(PI_SyoriTime, Com06.DATESTR_TYPE.ALL).ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & """"
+            PO_OneLine &= ",""" & Com06.Com06_ToDate(PI_SyoriTime, Com06.DATESTR_TYPE.ALL).ToString("HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & """"
             PO_OneLine &= ",""" & MDL_Main.g_sComment & """"
 
 

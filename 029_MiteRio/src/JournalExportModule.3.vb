@@ -17,11 +17,11 @@ Partial Module JournalExportModule
     '----------------------------------------------------------------------------
     '   支払データを処理する時に１レコード作成する処理
     '----------------------------------------------------------------------------
-    Private Function MakeWkData_Sha(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function MakeWkData_Sha(ByRef PI_frmSyori As FRM_COM09_001, _
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim SqlStr As String
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim Ds_Sha As DataSet = Nothing
         Dim Ds_Sha_Rireki_Del As DataSet = Nothing
         Dim Wk_MntYmd As String = ""
@@ -52,7 +52,7 @@ Partial Module JournalExportModule
             ' switched on. In every other case only the ordinary rows from the step above are
             ' written, and the progress bar advances by 100 instead of 300.
             If g_nOutKbn = genmOutKbn.Mi And _
-               FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+               FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '----------------------------------------------------------------------
                 ' c)-1.支払データを取得するＳＱＬ文を作成する。       'ADD 2013/05/10
                 '----------------------------------------------------------------------
@@ -76,13 +76,13 @@ Partial Module JournalExportModule
                 '----------------------------------------------------
                 '   SQL文を実行
                 '----------------------------------------------------
-                ErrRtn = FkMain.gcnnMain.ExecuteAdapter(SqlStr, Ds_Sha, "")
+                ErrRtn = FK01.gcnnMain.ExecuteAdapter(SqlStr, Ds_Sha, "")
 
                 ' Inv is accepted along with Ok; any other result stops the step with a read-error
                 ' message.
                 Select Case ErrRtn
-                    Case DatabaseDefinitions.Com01Err.Ok
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "弥生仕訳ワーク(支払)の読み込みに失敗しました。"
                         Exit Try
@@ -148,7 +148,7 @@ Partial Module JournalExportModule
                 SqlStr = SqlStr & "WHERE "
                 SqlStr = SqlStr & " SHL.LOG_FL = 4 AND "                                                  'ADD 2013/05/10
                 SqlStr = SqlStr & " SHL.TENSO_FL = 2 AND "                                                'ADD 2013/05/10
-                SqlStr = SqlStr & " SHL.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "       'ADD 2013/05/10
+                SqlStr = SqlStr & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "       'ADD 2013/05/10
                 '----------------------------------------------------
                 '   抽出データセット生成
                 '----------------------------------------------------
@@ -156,11 +156,11 @@ Partial Module JournalExportModule
                 '----------------------------------------------------
                 '   SQL文を実行
                 '----------------------------------------------------
-                ErrRtn = FkMain.gcnnMain.ExecuteAdapter(SqlStr, Ds_Sha_Rireki_Del, "")
+                ErrRtn = FK01.gcnnMain.ExecuteAdapter(SqlStr, Ds_Sha_Rireki_Del, "")
 
                 Select Case ErrRtn
-                    Case DatabaseDefinitions.Com01Err.Ok
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "支払履歴データヘッダの読み込みに失敗しました。"
                         Exit Try
@@ -251,7 +251,7 @@ Partial Module JournalExportModule
                                           ByRef PO_MntYmd As String, _
                                           ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim ds_temp As DataSet = Nothing
 
         Seek_DR11_URI_HD_LOG = -255
@@ -275,19 +275,19 @@ Partial Module JournalExportModule
             ' The sales lookup, like the purchase one, also requires KEIJO_FL 1. The payment and
             ' receipt lookups do not.
             SqlStr = SqlStr & " UHL.KEIJO_FL = 1 AND "
-            SqlStr = SqlStr & " UHL.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            SqlStr = SqlStr & " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             SqlStr = SqlStr & "ORDER BY "
             SqlStr = SqlStr & " UHL.MNT_YMD DESC "
             ds_temp = New DataSet
             'SQL文実行
-            ErrRtn = FkMain.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
+            ErrRtn = FK01.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
             Select Case ErrRtn
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' A null MNT_YMD cannot be converted to String. The exception is caught below
                     ' and reported with -255.
                     PO_MntYmd = ds_temp.Tables(0).Rows(0).Item("MNT_YMD")
                     Seek_DR11_URI_HD_LOG = 0
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' 15 means no sent log version was found for a slip that needs reversing. The
                     ' message names the slip number.
                     Seek_DR11_URI_HD_LOG = 15
@@ -334,7 +334,7 @@ Partial Module JournalExportModule
                                             ByRef PO_MntYmd As String, _
                                             ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim ds_temp As DataSet = Nothing
 
         Seek_DR71_NYUKN_HD_LOG = -255
@@ -353,17 +353,17 @@ Partial Module JournalExportModule
             SqlStr = SqlStr & " NHL.DATA_NO = " & PI_DataNo & " AND "
             ' Unlike the sales and purchase lookups, this one has no KEIJO_FL condition.
             SqlStr = SqlStr & " NHL.TENSO_FL = 1 AND "
-            SqlStr = SqlStr & " NHL.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            SqlStr = SqlStr & " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             SqlStr = SqlStr & "ORDER BY "
             SqlStr = SqlStr & " NHL.MNT_YMD DESC "
             ds_temp = New DataSet
             'SQL文実行
-            ErrRtn = FkMain.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
+            ErrRtn = FK01.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
             Select Case ErrRtn
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_MntYmd = ds_temp.Tables(0).Rows(0).Item("MNT_YMD")
                     Seek_DR71_NYUKN_HD_LOG = 0
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Seek_DR71_NYUKN_HD_LOG = 15
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & _
                                 "転記後修正/削除した入金データの履歴データが削除されています。" & vbCrLf & _
@@ -408,7 +408,7 @@ Partial Module JournalExportModule
                                           ByRef PO_MntYmd As String, _
                                           ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim ds_temp As DataSet = Nothing
 
         Seek_DR31_SIR_HD_LOG = -255
@@ -427,17 +427,17 @@ Partial Module JournalExportModule
             SqlStr = SqlStr & " SHL.DATA_NO = " & PI_DataNo & " AND "
             SqlStr = SqlStr & " SHL.TENSO_FL = 1 AND "
             SqlStr = SqlStr & " SHL.KEIJO_FL = 1 AND "
-            SqlStr = SqlStr & " SHL.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            SqlStr = SqlStr & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             SqlStr = SqlStr & "ORDER BY "
             SqlStr = SqlStr & " SHL.MNT_YMD DESC "
             ds_temp = New DataSet
             'SQL文実行
-            ErrRtn = FkMain.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
+            ErrRtn = FK01.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
             Select Case ErrRtn
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_MntYmd = ds_temp.Tables(0).Rows(0).Item("MNT_YMD")
                     Seek_DR31_SIR_HD_LOG = 0
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Seek_DR31_SIR_HD_LOG = 15
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & _
                                 "転記後修正/削除した仕入データの履歴データが削除されています。" & vbCrLf & _
@@ -482,7 +482,7 @@ Partial Module JournalExportModule
                                           ByRef PO_MntYmd As String, _
                                           ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim ds_temp As DataSet = Nothing
 
         Seek_DR81_SHA_HD_LOG = -255
@@ -502,17 +502,17 @@ Partial Module JournalExportModule
             ' No KEIJO_FL condition here either; only sent versions for this company are
             ' considered.
             SqlStr = SqlStr & " SHL.TENSO_FL = 1 AND "
-            SqlStr = SqlStr & " SHL.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            SqlStr = SqlStr & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             SqlStr = SqlStr & "ORDER BY "
             SqlStr = SqlStr & " SHL.MNT_YMD DESC "
             ds_temp = New DataSet
             'SQL文実行
-            ErrRtn = FkMain.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
+            ErrRtn = FK01.gcnnMain.ExecuteAdapter(SqlStr, ds_temp, "")
             Select Case ErrRtn
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_MntYmd = ds_temp.Tables(0).Rows(0).Item("MNT_YMD")
                     Seek_DR81_SHA_HD_LOG = 0
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Seek_DR81_SHA_HD_LOG = 15
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & _
                                 "転記後修正/削除した支払データの履歴データが削除されています。" & vbCrLf & _
@@ -556,7 +556,7 @@ Partial Module JournalExportModule
             PO_ErrMsg = ""
 
             Dim SqlStr As String
-            Dim ErrRtn As DatabaseDefinitions.Com01Err
+            Dim ErrRtn As Com01Def.Com01Err
 
             'SQL文字列作成
             SqlStr = ""
@@ -655,7 +655,7 @@ Partial Module JournalExportModule
                 SqlStr = SqlStr & " UH.TENSO_FL = 1 AND "
                 SqlStr = SqlStr & " UH.KEIJO_FL = 1 AND "
             Else
-                If FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then              'ADD 2013/05/10
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then              'ADD 2013/05/10
                     ' The outer parentheses are required because this OR group is joined to the
                     ' rest of the WHERE clause by AND. Without them the date, mode and company
                     ' conditions would apply only to the second branch.
@@ -694,26 +694,26 @@ Partial Module JournalExportModule
                 ' against SIME_YMD, and VoucherDateTo is ignored. An empty VoucherDateFrom means
                 ' no date filter at all.
                 If VoucherDateFrom.Trim <> "" Then
-                    SqlStr = SqlStr & " UH.SIME_YMD = '" & Replace(DateConversion.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
+                    SqlStr = SqlStr & " UH.SIME_YMD = '" & Replace(Com06.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
                 End If
             End If
             '2013/10/08 追加 ここから=====================================================================================
             SqlStr = SqlStr & " YSM.TENKI_KBN = " & CInt(g_nUriTenkiKbn) & " AND "
             '2013/10/08 追加 ここまで=====================================================================================
-            SqlStr = SqlStr & " UH.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            SqlStr = SqlStr & " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             'SQL文実行
-            ErrRtn = FkMain.gcnnMain.RunSql(SqlStr, 0)
+            ErrRtn = FK01.gcnnMain.RunSql(SqlStr, 0)
             Select Case ErrRtn
                 ' A duplicate key, or a lock held by another session, gets its own message. The
                 ' result stays -255 in both cases.
-                Case DatabaseDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(弥生仕訳ワーク(売上))"
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(弥生仕訳ワーク(売上))"
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     Insert_WF21_SIWAKE_URI_Kuro = 0
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(売上)の追加に失敗しました。"

@@ -23,7 +23,7 @@ Partial Module JournalExportModule
             '初期処理
             PO_ErrMsg = ""                                                              'エラーメッセージ
 
-            Dim eErr As DatabaseDefinitions.Com01Err                                    'SQL実行結果
+            Dim eErr As Com01Def.Com01Err                                    'SQL実行結果
             Dim sSql As String = ""                                                     'SQL文
 
             '弥生仕訳ワーク(売上)の追加(赤データ)
@@ -133,17 +133,17 @@ Partial Module JournalExportModule
             ' holds for its class.
             sSql &= " YSM.TENKI_KBN = " & CInt(g_nUriTenkiKbn) & " AND "
             ' Every earlier condition ends in AND, so the company condition must stay last.
-            sSql &= " UHL.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            sSql &= " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            eErr = FkMain.gcnnMain.RunSql(sSql, 0)
+            eErr = FK01.gcnnMain.RunSql(sSql, 0)
             Select Case eErr
-                Case DatabaseDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(売上))"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(売上))"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(売上)の追加に失敗しました。"
                     Exit Try
@@ -182,7 +182,7 @@ Partial Module JournalExportModule
             '初期処理
             PO_ErrMsg = ""                          'エラーメッセージ
 
-            Dim eErr As DatabaseDefinitions.Com01Err                'SQL実行結果
+            Dim eErr As Com01Def.Com01Err                'SQL実行結果
             Dim sSql As String = ""                                 'SQL文
 
             '弥生仕訳ワーク(入金)の追加(黒データ)
@@ -300,23 +300,23 @@ Partial Module JournalExportModule
                 End If
             ElseIf VoucherDateFrom.Trim() <> "" Then
                 ' The closing day is an exact match on the converted value, not a range.
-                sSql &= " NH.SIME_YMD = '" & Replace(DateConversion.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
+                sSql &= " NH.SIME_YMD = '" & Replace(Com06.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
             End If
             ' Every earlier condition ends in AND, so the company condition must stay last.
             sSql &= " YSM.TENKI_KBN = " & CInt(g_nNykTenkiKbn) & " AND "
-            sSql &= " NH.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            sSql &= " NH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             ' 0 is returned only for Normal. A key clash or lock leaves -255 and a message naming
             ' the receipt work table.
-            eErr = FkMain.gcnnMain.RunSql(sSql, 0)
+            eErr = FK01.gcnnMain.RunSql(sSql, 0)
             Select Case eErr
-                Case DatabaseDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の追加に失敗しました。"
                     Exit Try
@@ -360,7 +360,7 @@ Partial Module JournalExportModule
             '初期処理
             PO_ErrMsg = ""                          'エラーメッセージ
 
-            Dim eErr As DatabaseDefinitions.Com01Err                'SQL実行結果
+            Dim eErr As Com01Def.Com01Err                'SQL実行結果
             Dim sSql As String = ""                                 'SQL文
 
             '弥生仕訳ワーク(入金)の追加(赤データ)
@@ -469,17 +469,17 @@ Partial Module JournalExportModule
             sSql &= " NHL.MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "' AND "
             sSql &= " YSM.TENKI_KBN = " & CInt(g_nNykTenkiKbn) & " AND "
             ' Every earlier condition ends in AND, so the company condition must stay last.
-            sSql &= " NHL.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' "
+            sSql &= " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            eErr = FkMain.gcnnMain.RunSql(sSql, 0)
+            eErr = FK01.gcnnMain.RunSql(sSql, 0)
             Select Case eErr
-                Case DatabaseDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(弥生仕訳ワーク(入金))"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "弥生仕訳ワーク(入金)の追加に失敗しました。"
                     Exit Try

@@ -12,7 +12,7 @@ Partial Module JournalExportModule
         ' Ret stays -255 on every error path and on any exception, and PO_ErrMsg then carries the
         ' reason. It becomes 0 only when RunSql reports no error.
         Dim Ret As Integer = -255
-        Dim ErrCode As DatabaseDefinitions.Com01Err
+        Dim ErrCode As Com01Def.Com01Err
         Try
             PO_ErrMsg = ""
 
@@ -152,7 +152,7 @@ Partial Module JournalExportModule
                 strSql = strSql & " SH.KEIJO_FL = " & 1 & " AND "
             Else
                 '赤黒転記="0:あり" の場合
-                If FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     '   OR (転送フラグ=2 AND 計上フラグ=0) のレコードが対象
                     strSql = strSql & " ("
                     ' The outer parentheses are needed because AND binds tighter than OR. Without
@@ -198,13 +198,13 @@ Partial Module JournalExportModule
 
             ' RunSql results are mapped to three messages: a duplicate primary key in the work
             ' table, a lock held by another process, and any other nonzero code.
-            If ErrCode = DatabaseDefinitions.Com01Err.PrKeyErr Then
+            If ErrCode = Com01Def.Com01Err.PrKeyErr Then
                 '主キーエラー
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                             "(弥生仕訳ワーク(仕入))"
                 Return Ret
 
-            ElseIf ErrCode = DatabaseDefinitions.Com01Err.LockErr Then
+            ElseIf ErrCode = Com01Def.Com01Err.LockErr Then
                 '排他エラー
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(弥生仕訳ワーク(仕入))"
@@ -245,7 +245,7 @@ Partial Module JournalExportModule
                                                  ByRef PO_ErrMsg As String,
                                                  Optional ByVal PI_MntYmd_Del As String = "") As Integer
         Dim Ret As Integer = -255
-        Dim ErrCode As DatabaseDefinitions.Com01Err
+        Dim ErrCode As Com01Def.Com01Err
         Try
             PO_ErrMsg = ""
 
@@ -383,13 +383,13 @@ Partial Module JournalExportModule
             'データセットへの取込
             ErrCode = gcnnMain.RunSql(strSql, 0)
 
-            If ErrCode = DatabaseDefinitions.Com01Err.PrKeyErr Then
+            If ErrCode = Com01Def.Com01Err.PrKeyErr Then
                 '主キーエラー
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                             "(弥生仕訳ワーク(仕入))"
                 Return Ret
 
-            ElseIf ErrCode = DatabaseDefinitions.Com01Err.LockErr Then
+            ElseIf ErrCode = Com01Def.Com01Err.LockErr Then
                 '排他エラー
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(弥生仕訳ワーク(仕入))"
@@ -425,7 +425,7 @@ Partial Module JournalExportModule
         ' The payment copy has no KEIJO_FL condition and no red/black variant; only TENSO_FL
         ' selects the rows.
         Dim Ret As Integer = -255
-        Dim ErrCode As DatabaseDefinitions.Com01Err
+        Dim ErrCode As Com01Def.Com01Err
         Try
             PO_ErrMsg = ""
 
@@ -563,13 +563,13 @@ Partial Module JournalExportModule
             'データセットへの取込
             ErrCode = gcnnMain.RunSql(strSql, 0)
 
-            If ErrCode = DatabaseDefinitions.Com01Err.PrKeyErr Then
+            If ErrCode = Com01Def.Com01Err.PrKeyErr Then
                 '主キーエラー
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                             "(弥生仕訳ワーク(支払))"
                 Return Ret
 
-            ElseIf ErrCode = DatabaseDefinitions.Com01Err.LockErr Then
+            ElseIf ErrCode = Com01Def.Com01Err.LockErr Then
                 '排他エラー
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                             "(弥生仕訳ワーク(支払))"

@@ -16,7 +16,7 @@ Partial Module JournalExportModule
         ' failure, with PO_ErrMsg set.
         Dim strSQL As String
         Dim intRtn As Integer
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Insert_WF21_SIWAKE_SHA_Aka = -255
         Try
             PO_ErrMsg = ""
@@ -166,15 +166,15 @@ Partial Module JournalExportModule
 
             ' Primary-key and lock failures get their own messages, and every non-Ok result
             ' returns -255.
-            If ErrRtn = DatabaseDefinitions.Com01Err.PrKeyErr Then
+            If ErrRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf &
                             "(弥生仕訳ワーク(支払))"
                 GoTo LblExit
-            ElseIf ErrRtn = DatabaseDefinitions.Com01Err.LockErr Then
+            ElseIf ErrRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf &
                             "(弥生仕訳ワーク(支払))"
                 GoTo LblExit
-            ElseIf ErrRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            ElseIf ErrRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "弥生仕訳ワーク(支払)の追加に失敗しました。"
                 GoTo LblExit
             End If
@@ -193,7 +193,7 @@ LblExit:
 
     '''========================================================================================
     ''' <summary>	弥生仕訳ワークの データ更新 売上データ(金額項目) </summary>
-    Private Function UpdateWkData_Uri(ByRef PI_frmSyori As ProcessingForm,
+    Private Function UpdateWkData_Uri(ByRef PI_frmSyori As FRM_COM09_001,
                                       ByRef PO_ErrMsg As String) As Integer
         ' Sales put the tax on the credit side. A normal line with ZEIOFF 1000 and ZEI 100 gets
         ' KARI_GAK 1100, KARI_ZEI 0, KASI_GAK 1100 and KASI_ZEI 100. Each call below rewrites a
@@ -210,8 +210,8 @@ LblExit:
             '   売上管理で使う更新
             '----------------------
             '課税区分==課税(伝票ヘッダー)
-            intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.DenSoto,           '0:伝票入力-送れ額
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.DenSoto,           '0:伝票入力-送れ額
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "(ZEIOFF + ZEI)", "0", "(ZEIOFF + ZEI)", "ZEI",
                                             PO_ErrMsg)
             If intRtn <> 0 Then
@@ -223,8 +223,8 @@ LblExit:
             PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
             '課税区分==課税(伝票明細)
-            intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.DenMeisaiSoto,    '1:伝票入力-内訳送れ額
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.DenMeisaiSoto,    '1:伝票入力-内訳送れ額
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "(ZEIOFF + ZEI)", "0", "(ZEIOFF + ZEI)", "ZEI",
                                             PO_ErrMsg)
             If intRtn <> 0 Then
@@ -234,8 +234,8 @@ LblExit:
             PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
             '課税区分==内消費税
-            intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.DenUti,           '2:伝票入力-内消費税
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.DenUti,           '2:伝票入力-内消費税
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "(ZEIOFF + ZEI)", "0", "(ZEIOFF + ZEI)", "ZEI",
                                             PO_ErrMsg)
             If intRtn <> 0 Then
@@ -246,19 +246,19 @@ LblExit:
 
             '課税区分==請求書単位
             'UPD 2016/05/26 弥生対応 -------------------------------------------------_BEGIN
-            If gunyZEI_SANSYUTU = FkDefs.genmZeiSansyutu.Gyou Then
+            If gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
                 ' With per-line tax calculation, normal lines carry the gross ZEIOFF + ZEI and tax
                 ' lines carry ZEI.
-                intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+                intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                                 "(ZEIOFF + ZEI)", "0", "(ZEIOFF + ZEI)", "ZEI",
                                                 PO_ErrMsg)
                 If intRtn <> 0 Then GoTo LblExit
                 m_Step_SetKin.PbrVal += 50        '進捗バーの値
                 PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
-                intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.ZeiLine,            '税ライン
+                intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.ZeiLine,            '税ライン
                                                 "ZEI", "0", "ZEI", "ZEI",
                                                 PO_ErrMsg)
                 If intRtn <> 0 Then GoTo LblExit
@@ -268,8 +268,8 @@ LblExit:
                 ' Otherwise normal lines carry only the net ZEIOFF with no tax. The tax is booked
                 ' once on the tax line from IKKATUZEI, e.g. 1000 on the normal line and 100 on the
                 ' tax line as the amount on both sides and as the credit tax.
-                intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+                intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                                 "ZEIOFF", "0",
                                                 "ZEIOFF", "0",
                                                 PO_ErrMsg)
@@ -280,8 +280,8 @@ LblExit:
                 PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
                 'UPD 2016/06/13 1円ずれ対応 -------------------------------------------------_END
 
-                intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.ZeiLine,            '税ライン
+                intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.ZeiLine,            '税ライン
                                                 "IKKATUZEI", "0",
                                                 "IKKATUZEI", "IKKATUZEI",
                                                 PO_ErrMsg)
@@ -295,8 +295,8 @@ LblExit:
             End If
 
             '課税区分==非課税
-            intRtn = Update_WF21_SIWAKE_URI(FkDefs.genmTaxProcFl.Nasi,              '9:非課税
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_URI(FKDef.genmTaxProcFl.Nasi,              '9:非課税
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "ZEIOFF", "0",
                                             "ZEIOFF", "0",
                                             PO_ErrMsg)
@@ -320,7 +320,7 @@ LblExit:
 
     '''========================================================================================
     ''' <summary>	弥生仕訳ワークの データ更新 仕入データ(金額項目) </summary>
-    Private Function UpdateWkData_Sir(ByRef PI_frmSyori As ProcessingForm,
+    Private Function UpdateWkData_Sir(ByRef PI_frmSyori As FRM_COM09_001,
                                       ByRef PO_ErrMsg As String) As Integer
         ' Purchases put the tax on the debit side. ZEIOFF 1000 and ZEI 100 give KARI_GAK 1100,
         ' KARI_ZEI 100, KASI_GAK 1100 and KASI_ZEI 0. Unlike sales, DenSoto tax lines are also
@@ -333,8 +333,8 @@ LblExit:
 
             'UPD 2016/05/26 弥生対応 -------------------------------------------------_BEGIN
             '課税区分==課税(伝票ヘッダー)
-            intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.DenSoto,           '0:伝票入力-送れ額
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.DenSoto,           '0:伝票入力-送れ額
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", PO_ErrMsg)
             If intRtn <> 0 Then
                 GoTo LblExit
@@ -344,8 +344,8 @@ LblExit:
             PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
             '課税区分==課税 & 伝票単位：ON
-            intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.DenSoto,           '0:伝票入力-送れ額
-                                            FkDefs.genmZeidenFl.ZeiLine,            '税ライン
+            intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.DenSoto,           '0:伝票入力-送れ額
+                                            FKDef.genmZeidenFl.ZeiLine,            '税ライン
                                             "ZEI", "ZEI", "ZEI", "0", PO_ErrMsg)
             If intRtn <> 0 Then
                 GoTo LblExit
@@ -354,8 +354,8 @@ LblExit:
             PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
             '課税区分==課税(伝票明細)
-            intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.DenMeisaiSoto,    '1:伝票入力-内訳送れ額
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.DenMeisaiSoto,    '1:伝票入力-内訳送れ額
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", PO_ErrMsg)
             If intRtn <> 0 Then
                 GoTo LblExit
@@ -364,8 +364,8 @@ LblExit:
             PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
             '課税区分==内消費税
-            intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.DenUti,           '2:伝票入力-内消費税
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.DenUti,           '2:伝票入力-内消費税
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", PO_ErrMsg)
             If intRtn <> 0 Then
                 GoTo LblExit
@@ -375,11 +375,11 @@ LblExit:
 
             '課税区分==請求書単位
             'UPD 2016/05/26 弥生対応 -------------------------------------------------_BEGIN
-            If gunyZEI_SANSYUTU = FkDefs.genmZeiSansyutu.Gyou Then
+            If gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
                 ' With per-line tax calculation, normal lines carry ZEIOFF + ZEI with the tax on
                 ' the debit side, and tax lines carry ZEI.
-                intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+                intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                                 "(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", PO_ErrMsg)
                 If intRtn <> 0 Then
                     GoTo LblExit
@@ -387,8 +387,8 @@ LblExit:
                 m_Step_SetKin.PbrVal += 50        '進捗バーの値
                 PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
-                intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.ZeiLine,            '税ライン
+                intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.ZeiLine,            '税ライン
                                                 "ZEI", "ZEI", "ZEI", "0", PO_ErrMsg)
                 If intRtn <> 0 Then
                     GoTo LblExit
@@ -398,8 +398,8 @@ LblExit:
             Else
                 ' Otherwise normal lines carry only ZEIOFF, and the tax line takes IKKATUZEI as
                 ' both debit amount and debit tax.
-                intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+                intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                                 "ZEIOFF", "0",
                                                 "ZEIOFF", "0", PO_ErrMsg)
                 If intRtn <> 0 Then
@@ -408,8 +408,8 @@ LblExit:
                 m_Step_SetKin.PbrVal += 50        '進捗バーの値
                 PI_frmSyori.ShowProgress(m_Step_SetKin.StepNo, m_Step_SetKin.PbrVal, m_Step_SetKin.PbrMax)
 
-                intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
-                                                FkDefs.genmZeidenFl.ZeiLine,            '税ライン
+                intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto,          '3:請求明細-請求額
+                                                FKDef.genmZeidenFl.ZeiLine,            '税ライン
                                                 "IKKATUZEI", "IKKATUZEI", "IKKATUZEI", "0", PO_ErrMsg)
                 If intRtn <> 0 Then
                     GoTo LblExit
@@ -419,8 +419,8 @@ LblExit:
             End If
 
             '課税区分==非課税
-            intRtn = Update_WF21_SIWAKE_SIR(FkDefs.genmTaxProcFl.Nasi,              '9:非課税
-                                            FkDefs.genmZeidenFl.NrmLine,            '0:通常ライン
+            intRtn = Update_WF21_SIWAKE_SIR(FKDef.genmTaxProcFl.Nasi,              '9:非課税
+                                            FKDef.genmZeidenFl.NrmLine,            '0:通常ライン
                                             "ZEIOFF", "0",
                                             "ZEIOFF", "0", PO_ErrMsg)
             If intRtn <> 0 Then
@@ -452,7 +452,7 @@ LblExit:
         ' KASI_KMK of 110 goes to PO_MiharaiKasiKmk, while the KASI_KMK of 114 goes to
         ' PO_MiharaiKariKmk. The FUSEN values come only from 114. All outputs are cleared first,
         ' so a failure leaves them blank or 0.
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim StrSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
         Read_C81_YAYOI_MiharaiKmk = -255
@@ -477,7 +477,7 @@ LblExit:
             Select Case ErrRtn
                 ' Inv is not treated as a read failure. If no rows come back, the outputs stay
                 ' blank and the check below reports the missing setting.
-                Case DatabaseDefinitions.Com01Err.Ok, DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                 Case Else
                     PO_ErrMsg = "弥生仕訳マスタの読み込みに失敗しました。"
                     GoTo LblExit
@@ -522,15 +522,15 @@ LblExit:
 
     '''========================================================================================
     ''' <summary>	弥生仕訳ワークを更新(売上データ用) </summary>
-    Private Function Update_WF21_SIWAKE_URI(ByVal PI_TaxProcFl As FkDefs.genmTaxProcFl,
-                                            ByVal PI_ZeidenFl As FkDefs.genmZeidenFl,
+    Private Function Update_WF21_SIWAKE_URI(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl,
+                                            ByVal PI_ZeidenFl As FKDef.genmZeidenFl,
                                             ByVal PI_KariGak_Sql As String,
                                             ByVal PI_KariZei_Sql As String,
                                             ByVal PI_KasiGak_Sql As String,
                                             ByVal PI_KasiZei_Sql As String,
                                             ByRef PO_ErrMsg As String) As Integer
 
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim IntRtnCod As Integer
         Dim strSQL As String
         Update_WF21_SIWAKE_URI = -255
@@ -557,11 +557,11 @@ LblExit:
 
             ' Only lock failures get their own message. Any other non-Ok result, key errors
             ' included, gets the general one.
-            If ErrRtn = DatabaseDefinitions.Com01Err.LockErr Then
+            If ErrRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                             "(弥生仕訳ワーク(売上)"
                 GoTo LblExit
-            ElseIf ErrRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            ElseIf ErrRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "弥生仕訳ワーク(売上)の更新に失敗しました。"
                 GoTo LblExit
             End If
@@ -578,15 +578,15 @@ LblExit:
 
     '''========================================================================================
     ''' <summary>	弥生仕訳ワークを更新(仕入データ用) </summary>
-    Private Function Update_WF21_SIWAKE_SIR(ByVal PI_TaxProcFl As FkDefs.genmTaxProcFl,
-                                            ByVal PI_ZeidenFl As FkDefs.genmZeidenFl,
+    Private Function Update_WF21_SIWAKE_SIR(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl,
+                                            ByVal PI_ZeidenFl As FKDef.genmZeidenFl,
                                             ByVal PI_KariGak_Sql As String,
                                             ByVal PI_KariZei_Sql As String,
                                             ByVal PI_KasiGak_Sql As String,
                                             ByVal PI_KasiZei_Sql As String,
                                             ByRef PO_ErrMsg As String) As Integer
 
-        Dim ErrRtn As DatabaseDefinitions.Com01Err
+        Dim ErrRtn As Com01Def.Com01Err
         Dim IntRtnCod As Integer
         Dim strSQL As String
         Update_WF21_SIWAKE_SIR = -255
@@ -613,11 +613,11 @@ LblExit:
 
             ' Only lock failures get their own message. Any other non-Ok result gets the general
             ' one.
-            If ErrRtn = DatabaseDefinitions.Com01Err.LockErr Then
+            If ErrRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                             "(弥生仕訳ワーク(仕入)"
                 GoTo LblExit
-            ElseIf ErrRtn <> DatabaseDefinitions.Com01Err.Ok Then
+            ElseIf ErrRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "弥生仕訳ワーク(仕入)の更新に失敗しました。"
                 GoTo LblExit
             End If

@@ -21,12 +21,12 @@ Partial Module JournalExportModule
     ' 戻値：0      = 正常
     '       0以外  = エラー
     '-------------------------------------------------------------------------------
-    Private Function ReadWkData_Uri_1_Denpyo(ByRef PI_frmSyori As ProcessingForm, _
+    Private Function ReadWkData_Uri_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001, _
                                              ByVal PI_IsAkaTenki As Boolean, _
                                              ByRef PO_ErrMsg As String) As Integer
 
 
-        Dim vntErr As DatabaseDefinitions.Com01Err
+        Dim vntErr As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -127,7 +127,7 @@ Partial Module JournalExportModule
             strSQL &= "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes are doubled so the company code stays inside the SQL string
             ' literal.
-            strSQL &= "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            strSQL &= "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL &= "   YSM.TENKI_KBN = " & 1 & ") "
 
             strSQL &= " LEFT JOIN M01_KAZEI_HD AS M01H ON "
@@ -208,12 +208,12 @@ Partial Module JournalExportModule
 
             ds = New DataSet
 
-            vntErr = FkMain.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            vntErr = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
 
             If vntErr <> 0 Then
                 ' A result that is too large returns 15 with no message. Other read failures
                 ' return -255 with a message.
-                If vntErr = DatabaseDefinitions.Com01Err.Inv Then
+                If vntErr = Com01Def.Com01Err.Inv Then
                     ReadWkData_Uri_1_Denpyo = 15 'データ件数オーバーフロー
                     Exit Function
                 End If
@@ -268,7 +268,7 @@ Partial Module JournalExportModule
                         GrpKey.TEKI_NM1 = CStr(.Item("TEKI_NM1")).Trim
                         GrpKey.TEKI_NM2 = CStr(.Item("TEKI_NM2")).Trim
                         GrpKey.TORISK_CD = CStr(.Item("TOKSK_CD")).Trim
-                        GrpKey.TAX_PROC_FL = CType(CInt(.Item("TAX_PROC_FL")), FkDefs.genmTaxProcFl)
+                        GrpKey.TAX_PROC_FL = CType(CInt(.Item("TAX_PROC_FL")), FKDef.genmTaxProcFl)
                         GrpKey.TORISK_YAYOI_HJO = CStr(.Item("M32_YAYOI_HJO")).Trim
                         GrpKey.BUKA_YAYOI_BMN = CStr(.Item("M28_YAYOI_BMN")).Trim
 
@@ -364,7 +364,7 @@ Partial Module JournalExportModule
                             .KASI_BMN = CStr(drRow.Item("C81_KASI_BMN")).Trim
                         End If
 
-                        .KASI_ZEIKBN = GetKasiZeiKbn(g_nUriTenkiKbn, GrpKey.TAX_PROC_FL, CType(CInt(drRow.Item("ZEIRIT_KBN")), FkDefs.genmZeiRitKbn), CInt(drRow.Item("ZEIRIT")), CType(CInt(drRow.Item("ZEIDEN_FL")), FkDefs.genmZeidenFl), blnGyakuSiwake)
+                        .KASI_ZEIKBN = GetKasiZeiKbn(g_nUriTenkiKbn, GrpKey.TAX_PROC_FL, CType(CInt(drRow.Item("ZEIRIT_KBN")), FKDef.genmZeiRitKbn), CInt(drRow.Item("ZEIRIT")), CType(CInt(drRow.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), blnGyakuSiwake)
 
                         .KASI_GAK = CDec(drRow.Item("KASI_GAK"))
 

@@ -13,7 +13,7 @@ Partial Module JournalExportModule
     '      ：-255    : キャッチエラー
     '　備考：
     '--------------------------------------------------------------------------------
-    Private Function ReadWkData_Uri_2_DayGrp(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Uri_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001,
                                              ByVal PI_IsAkaTenki As Boolean,
                                              ByRef PO_ErrMsg As String) As Integer
 
@@ -21,7 +21,7 @@ Partial Module JournalExportModule
         ' first.
         ReadWkData_Uri_2_DayGrp = -255
 
-        Dim iRtn As DatabaseDefinitions.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim strErrMsg As String
         Dim dsGet As DataSet = Nothing
 
@@ -178,8 +178,8 @@ Partial Module JournalExportModule
             dsGet = New DataSet
             iRtn = gcnnMain.ExecuteAdapter(strSQL, dsGet, strErrMsg)
 
-            If iRtn <> DatabaseDefinitions.Com01Err.Suc Then
-                If iRtn = DatabaseDefinitions.Com01Err.Inv Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
+                If iRtn = Com01Def.Com01Err.Inv Then
                     ' An Inv result returns 15 with no message. Any other failure sets the message
                     ' and keeps -255.
                     ReadWkData_Uri_2_DayGrp = 15
@@ -333,7 +333,7 @@ Partial Module JournalExportModule
                     ' An empty description falls back to the slash-formatted date followed by the
                     ' slip-type name.
                     If .TEKIYOU = "" Then
-                        .TEKIYOU = DateConversion.ToYMDFormat(typKey.DEN_YMD, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(dsGet.Tables(0).Rows(iLoopCnt1)("DENKU_RM")).Trim
+                        .TEKIYOU = Com06.ToYMDFormat(typKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(dsGet.Tables(0).Rows(iLoopCnt1)("DENKU_RM")).Trim
                     End If
 
                     .BANGOU = Space(10)

@@ -16,13 +16,13 @@ Partial Module JournalExportModule
     '                 0     ：正常
     '                 上記以外：SQLエラー
     '==============================================================================
-    Private Function ReadWkData_Uri_3_ToriskGrp(ByRef PI_frmSyori As ProcessingForm,
+    Private Function ReadWkData_Uri_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001,
                                                 ByVal PI_IsAkaTenki As Boolean,
                                                 ByRef PO_ErrMsg As String) As Integer
 
         Dim sbSQL As New System.Text.StringBuilder(1500)
 
-        Dim ret As DatabaseDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim OutMsg As String
         Dim dsWK As DataSet = Nothing
         Dim lngRecCnt As Integer
@@ -52,7 +52,7 @@ Partial Module JournalExportModule
             sbSQL.Append(" SW.TAX_PROC_FL, ")
             sbSQL.Append(" SW.M32_YAYOI_HJO, ")
 
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sbSQL.Append(" SW.M28_YAYOI_BMN, ")
             Else
                 ' Keeps the column present so the row reading below needs no branch; it is left
@@ -123,14 +123,14 @@ Partial Module JournalExportModule
             sbSQL.Append("  (SW.DENKU_CD = YSM.DENKU_CD AND ")
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' string literal.
-            sbSQL.Append("   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND ")
+            sbSQL.Append("   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND ")
             sbSQL.Append("   YSM.TENKI_KBN = " & genmTenkiKbn.eTori & ") ")
             sbSQL.Append(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             sbSQL.Append("  (SW.KAZEI_CD = M01H.KAZEI ) ")
 
             sbSQL.Append("WHERE ")
             sbSQL.Append(" SW.KEIJO_FL = " & genmKeijoFl.eTori & " AND ")
-            sbSQL.Append(" NOT (SW.TAX_PROC_FL IN ( " & FkDefs.genmTaxProcFl.eUtiwakeLosGain & ", " & FkDefs.genmTaxProcFl.eUtiwakeGainLos & ") AND SW.ZEIDEN_FL = " & FkDefs.genmZeidenFl.eTori & ") AND ")
+            sbSQL.Append(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.eUtiwakeLosGain & ", " & FKDef.genmTaxProcFl.eUtiwakeGainLos & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.eTori & ") AND ")
 
             ' A red reversal reads only rows whose data class is not normal; the normal run reads
             ' only normal rows.
@@ -145,7 +145,7 @@ Partial Module JournalExportModule
             sbSQL.Append(" SW.TAX_PROC_FL, ")
             sbSQL.Append(" SW.M32_YAYOI_HJO, ")
 
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sbSQL.Append(" SW.M28_YAYOI_BMN, ")
             End If
 
@@ -189,23 +189,23 @@ Partial Module JournalExportModule
             ' The order must begin with the same key the loop compares, so that all rows of one
             ' group are adjacent; otherwise one group would be split into several first/last runs.
             sbSQL.Append("ORDER BY ")
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sbSQL.Append(" WK.TOKSK_CD, WK.TAX_PROC_FL, WK.M28_YAYOI_BMN, WK.KARI_KMK, WK.DENKU_CD ")
             Else
                 sbSQL.Append(" WK.TOKSK_CD, WK.TAX_PROC_FL, WK.KARI_KMK, WK.DENKU_CD ")
             End If
             'SQL実行
             dsWK = New System.Data.DataSet
-            ret = FkMain.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsWK, "")
+            ret = FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, dsWK, "")
 
             ' Only Inv returns the SQL exception code with no message; any other failure sets a
             ' message and returns -255.
-            If ret = DatabaseDefinitions.Com01Err.Inv Then
+            If ret = Com01Def.Com01Err.Inv Then
                 ReadWkData_Uri_3_ToriskGrp = Com07.Com07Err.eModeFix_SQLException
                 ' Leaving by GoTo still runs the Finally block, so the data set is disposed and
                 ' the progress bar is advanced on every exit.
                 GoTo SubExit
-            ElseIf ret <> DatabaseDefinitions.Com01Err.Nml Then
+            ElseIf ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "弥生仕訳ワーク(売上)の読み込みに失敗しました。"
                 GoTo SubExit
             End If
@@ -223,7 +223,7 @@ Partial Module JournalExportModule
             ' Dummy key values that differ from any trimmed customer code, so the first row always
             ' opens a new group.
             wkToriskGrp.TORISK_CD = "*---Dummy---*"
-            wkToriskGrp.TAX_PROC_FL = FkDefs.genmTaxProcFl.eNeedNon
+            wkToriskGrp.TAX_PROC_FL = FKDef.genmTaxProcFl.eNeedNon
             wkToriskGrp.BUKA_YAYOI_BMN = "*---Dummy---*"
             intCntMissData = 0
             wkIsFirstDataOfToriskGrp = False
@@ -246,11 +246,11 @@ Partial Module JournalExportModule
                     If g_nSyutuKjn = genmSyutuKjn.eKigen Then
                         wkToriskGrp.DEN_YMD = VoucherDateTo.Trim
                     Else
-                        wkToriskGrp.DEN_YMD = DateConversion.Com06_99toDD(VoucherDateFrom.Trim)
+                        wkToriskGrp.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
 
                     wkToriskGrp.TORISK_CD = CStr(drWk("TOKSK_CD")).Trim()
-                    wkToriskGrp.TAX_PROC_FL = CType(drWk("TAX_PROC_FL"), FkDefs.genmTaxProcFl)
+                    wkToriskGrp.TAX_PROC_FL = CType(drWk("TAX_PROC_FL"), FKDef.genmTaxProcFl)
                     wkToriskGrp.TORISK_YAYOI_HJO = CStr(drWk("M32_YAYOI_HJO")).Trim()
                     wkToriskGrp.BUKA_YAYOI_BMN = CStr(drWk("M28_YAYOI_BMN")).Trim()
 
@@ -305,7 +305,7 @@ Partial Module JournalExportModule
                         .KARI_HJO = CStr(drWk("C81_KARI_HJO")).Trim
                     End If
 
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(drWk("C81_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = Trim(wkToriskGrp.BUKA_YAYOI_BMN)
                         Else
@@ -326,7 +326,7 @@ Partial Module JournalExportModule
                         .KASI_HJO = CStr(drWk("C81_KASI_HJO")).Trim
                     End If
 
-                    If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(drWk("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(wkToriskGrp.BUKA_YAYOI_BMN)
                         Else
@@ -338,9 +338,9 @@ Partial Module JournalExportModule
 
                     .KASI_ZEIKBN = GetKasiZeiKbn(g_nUriTenkiKbn,
                                                  wkToriskGrp.TAX_PROC_FL,
-                                                 CType(drWk("ZEIRIT_KBN"), FkDefs.genmZeiRitKbn),
+                                                 CType(drWk("ZEIRIT_KBN"), FKDef.genmZeiRitKbn),
                                                  CInt(drWk("ZEIRIT")),
-                                                 CType(drWk("ZEIDEN_FL"), FkDefs.genmZeidenFl),
+                                                 CType(drWk("ZEIDEN_FL"), FKDef.genmZeidenFl),
                                                  wkZeiGakNoZero)
 
                     .KASI_GAK = CDec(drWk("KASI_GAK"))
@@ -358,7 +358,7 @@ Partial Module JournalExportModule
                         If g_nSyutuKjn = genmSyutuKjn.eKigen Then
                             .TEKIYOU = Microsoft.VisualBasic.Right(VoucherDateFrom, 4) & "～" & Microsoft.VisualBasic.Right(VoucherDateTo, 4) & " " & Trim(wkToriskGrp.TORISK_CD) & " " & Trim(wkToriskGrp.TORISK_YAYOI_HJO)
                         Else
-                            .TEKIYOU = Microsoft.VisualBasic.Right(DateConversion.Com06_99toDD(VoucherDateFrom), 4) & " " & Trim(wkToriskGrp.TORISK_CD) & " " & Trim(wkToriskGrp.TORISK_YAYOI_HJO)
+                            .TEKIYOU = Microsoft.VisualBasic.Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & Trim(wkToriskGrp.TORISK_CD) & " " & Trim(wkToriskGrp.TORISK_YAYOI_HJO)
                         End If
                     End If
 

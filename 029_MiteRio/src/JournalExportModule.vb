@@ -93,7 +93,7 @@ Partial Module JournalExportModule
     Private m_Step_WriteTxt As typStepInfo
 
     '課税区分マスタ情報
-    Private m_KazeiAll() As TaxRateModule.TaxRateRecord
+    Private m_KazeiAll() As MDL_FK14.TaxRateRecord
 
     ''' <summary>
     ''' These texts are shown by ProcessingForm in the order listed. Keep them in step with the
@@ -198,7 +198,7 @@ Partial Module JournalExportModule
                                ByVal PI_SyoriTime As String, _
                                ByRef PO_ErrMsg As String) As Integer
         ' Starts as Nothing so the Finally block can tell whether the form was created.
-        Dim wFRM_Processing As ProcessingForm = Nothing
+        Dim wFRM_Processing As FRM_COM09_001 = Nothing
 
         ' True only between a successful BeginTrans and Commit.
         Dim bTrnStarted As Boolean = False
@@ -233,14 +233,14 @@ Partial Module JournalExportModule
 
             ' The five step texts are given in the order the steps run below: make, set amounts,
             ' aggregate, update, write text.
-            wFRM_Processing = New ProcessingForm(PI_OwnerForm, True, New String() {C_NOTICE_MAKE_WK, _
+            wFRM_Processing = New FRM_COM09_001(PI_OwnerForm, True, New String() {C_NOTICE_MAKE_WK, _
                                                                                    C_NOTICE_SET_KIN, _
                                                                                    C_NOTICE_READ_WK, _
                                                                                    C_NOTICE_UPDATE_DB, _
                                                                                    C_NOTICE_WRITE_TXT})
 
             'トランザクション開始
-            If FkMain.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> 0 Then
                 ' bTrnStarted is still False here, so the Finally block issues no rollback.
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
@@ -257,7 +257,7 @@ Partial Module JournalExportModule
             End If
 
             '課税区分マスタを取得
-            nRet = TaxRateModule.FK14_SetKazeiInfo(m_KazeiAll, PO_ErrMsg)
+            nRet = MDL_FK14.FK14_SetKazeiInfo(m_KazeiAll, PO_ErrMsg)
             ' 15 from the tax master lookup gets its own message. Any other nonzero result keeps
             ' the message the callee put in PO_ErrMsg.
             Select Case nRet
@@ -342,7 +342,7 @@ Partial Module JournalExportModule
                     ' Only on an unoutput run with gunyAKAKUROTENKI_KBN = Ari does the True pass
                     ' run, and always before the False pass. On re-output only the False pass
                     ' runs. The same pairing repeats for every kind and every TenkiKbn below.
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Uri_1_Denpyo(wFRM_Processing, True, PO_ErrMsg)
                         ' The aggregation reads test "< 0", not "<> 0". A positive result counts
                         ' as success here, unlike the make, set-amount, combine and update steps.
@@ -367,7 +367,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.DayGrp
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Uri_2_DayGrp(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -389,7 +389,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.ToriskGrp
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Uri_3_ToriskGrp(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -411,7 +411,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.Gokei
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Uri_4_Gokei(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -438,7 +438,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.Denpyo
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Nyk_1_Denpyo(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -460,7 +460,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.DayGrp
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Nyk_2_DayGrp(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -482,7 +482,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.ToriskGrp
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Nyk_3_ToriskGrp(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -504,7 +504,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.Gokei
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Nyk_4_Gokei(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -531,7 +531,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.Denpyo
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sir_1_Denpyo(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -553,7 +553,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.DayGrp
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sir_2_DayGrp(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -575,7 +575,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.ToriskGrp
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sir_3_ToriskGrp(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -597,7 +597,7 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.Gokei
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sir_4_Gokei(wFRM_Processing, True, PO_ErrMsg)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -628,7 +628,7 @@ Partial Module JournalExportModule
                     ' empty strings for sYosanString and sKarikataCode, and 0 for nKamokuEdaOn and
                     ' nKymkRenBn. This lookup tests "<> 0", so a positive result here is a
                     ' failure.
-                    If FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                    If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                         nRet = Read_C81_YAYOI_MiharaiKmk(g_nShaTenkiKbn, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn, PO_ErrMsg)
                         If nRet <> 0 Then
                             Exit Function
@@ -637,7 +637,7 @@ Partial Module JournalExportModule
 
                     ' Same True-then-False pairing as the other kinds. Both passes get the same
                     ' account values read just above.
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sha_1_Denpyo(wFRM_Processing, True, PO_ErrMsg, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -659,14 +659,14 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.DayGrp
 
-                    If FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                    If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                         nRet = Read_C81_YAYOI_MiharaiKmk(g_nShaTenkiKbn, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn, PO_ErrMsg)
                         If nRet <> 0 Then
                             Exit Function
                         End If
                     End If
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sha_2_DayGrp(wFRM_Processing, True, PO_ErrMsg, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -688,14 +688,14 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.ToriskGrp
 
-                    If FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                    If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                         nRet = Read_C81_YAYOI_MiharaiKmk(g_nShaTenkiKbn, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn, PO_ErrMsg)
                         If nRet <> 0 Then
                             Exit Function
                         End If
                     End If
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sha_3_ToriskGrp(wFRM_Processing, True, PO_ErrMsg, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -717,14 +717,14 @@ Partial Module JournalExportModule
 
                 Case genmTenkiKbn.Gokei
 
-                    If FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then
+                    If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                         nRet = Read_C81_YAYOI_MiharaiKmk(g_nShaTenkiKbn, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn, PO_ErrMsg)
                         If nRet <> 0 Then
                             Exit Function
                         End If
                     End If
 
-                    If g_nOutKbn = genmOutKbn.Mi And FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                    If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nRet = ReadWkData_Sha_4_Gokei(wFRM_Processing, True, PO_ErrMsg, sYosanString, sKarikataCode, nKamokuEdaOn, nKymkRenBn)
                         If nRet < 0 Then
                             If nRet = -100 Then
@@ -809,7 +809,7 @@ Partial Module JournalExportModule
 
                 ' For sales and purchases, the order with Ari is: the header update, then the LOG
                 ' update, then the _Off update.
-                If FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
 
                     nRet = Update_DR11_URI_HD_LOG_All(wFRM_Processing, PO_ErrMsg)
                     If nRet <> 0 Then Exit Function
@@ -827,7 +827,7 @@ Partial Module JournalExportModule
                 nRet = Update_D71_NYUKN_HD_All(wFRM_Processing, PO_ErrMsg)
                 If nRet <> 0 Then Exit Function
 
-                If FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     nRet = Update_DR71_NYUKN_HD_LOG_All(wFRM_Processing, PO_ErrMsg)
                     If nRet <> 0 Then Exit Function
                 End If
@@ -839,7 +839,7 @@ Partial Module JournalExportModule
                 nRet = Update_D31_SIR_HD_All(wFRM_Processing, PO_ErrMsg)
                 If nRet <> 0 Then Exit Function
 
-                If FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
 
                     nRet = Update_DR31_SIR_HD_LOG_All(wFRM_Processing, PO_ErrMsg)
                     If nRet <> 0 Then Exit Function
@@ -855,7 +855,7 @@ Partial Module JournalExportModule
                 nRet = Update_D81_SHA_HD_All(wFRM_Processing, PO_ErrMsg)
                 If nRet <> 0 Then Exit Function
 
-                If FkMain.gunyAKAKUROTENKI_KBN = FkDefs.genmAkakuroTenkiKbn.Ari Then
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     nRet = Update_DR81_SHA_HD_LOG_All(wFRM_Processing, PO_ErrMsg)
                     If nRet <> 0 Then Exit Function
                 End If
@@ -880,7 +880,7 @@ Partial Module JournalExportModule
 
             ' Commit is the last database action. Everything from the work-table clear onward is
             ' committed or rolled back together.
-            FkMain.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' Cleared right after Commit so the Finally block does not roll back a committed
             ' transaction.
             bTrnStarted = False
@@ -900,7 +900,7 @@ Partial Module JournalExportModule
             ' BeginTrans passes through here, so the work-table clear, the header updates and the
             ' C33 insert are all undone unless Commit was reached.
             If bTrnStarted Then
-                FkMain.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 bTrnStarted = False
             End If
             ' A failure while closing the progress form is swallowed, so it cannot replace the

@@ -55,16 +55,16 @@ Module MDL_Main
             '既定のフォントで描画されるようにする
             Application.SetCompatibleTextRenderingDefault(False)
 
-            FkMain.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
 
-            If FkMain.FK01_Initialize(True, sErrMsg) <> 0 Then
+            If FK01.FK01_Initialize(True, sErrMsg) <> 0 Then
                 ' This skips the start log and FK01_Finalize. The message from FK01_Initialize is
                 ' shown in Finally.
                 GoTo EndProc
             End If
 
-            FkMain.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Dim fMain As New FRM_F21_001
             ' When the constructor has set DialogResult to Abort, the form is disposed without
@@ -76,7 +76,7 @@ Module MDL_Main
             End If
 
 
-            FkMain.FK01_Finalize()
+            FK01.FK01_Finalize()
 EndProc:
 
         Catch ex As Exception

@@ -21,7 +21,7 @@ Public Class AddTaxCategoryForm
 
         Try
             'ショートカットキー設定
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '***** 初期表示 *****
             Me.txtKazei.Text = ""

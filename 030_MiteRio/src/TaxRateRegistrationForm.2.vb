@@ -1,5 +1,5 @@
 Partial Public Class TaxRateRegistrationForm
-    Inherits TaxFormBase
+    Inherits FRM_COM01_001
 
     '********************************************************************************
     '*　クラス名    ：TaxRateRegistrationForm

@@ -11,7 +11,7 @@ Imports MiteRio.DB_Common
 Imports MiteRio.TextBoxClass
 
 Partial Public Class TaxRateRegistrationForm
-    Inherits TaxFormBase
+    Inherits FRM_COM01_001
 
     '============================================================================
     ' ■エラーチェック
@@ -192,7 +192,7 @@ Partial Public Class TaxRateRegistrationForm
 
         Try
             'ドロップダウンされていれば抜ける
-            If ControlDefaults.GetCustomControlIsDroppedDown(sender) Then Exit Try
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Try
 
             Select Case e.KeyCode
                 Case Keys.Enter           'ENTER

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports GrapeCity.Win.Editors
 
 Partial Public Class TaxRateRegistrationForm
-    Inherits TaxFormBase
+    Inherits FRM_COM01_001
 
 #Region "スプレッドの監視無効を考慮する"
 
@@ -60,7 +60,7 @@ Partial Public Class TaxRateRegistrationForm
                     Next
                     spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
                 Else
-                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = ControlDefaults.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
                     ' Restoring the colour alone leaves the whole range read-only; only the three
                     ' input fields are made editable again, so other columns right of the checkbox
                     ' stay locked.
@@ -142,7 +142,7 @@ Partial Public Class TaxRateRegistrationForm
 
             ' The log line is written before the header fields are read, so it is present even
             ' when ReadHdControlsToStruct fails.
-            FkCommon.FK01_WriteOpeLog("更新", "課税区分: " & KazeiCombo.Text & ", 課税区分分類: " & cboZeibun.Text)
+            FK01.FK01_WriteOpeLog("更新", "課税区分: " & KazeiCombo.Text & ", 課税区分分類: " & cboZeibun.Text)
 
 
             ' 画面上の内容の変更反映
@@ -209,7 +209,7 @@ Partial Public Class TaxRateRegistrationForm
                 .SIYO_KBN = UsageKindCombo.SelectedItem.Tag
                 .BIKOU = txtBikou.Text
                 .MNT_YMD = ""
-                .INPMAN = FkCommon.gstrInpMan
+                .INPMAN = FK01.gstrInpMan
 
                 .KousinSiji = ConsumptionTaxRepository.enmKouSiji.Upd
 
@@ -260,7 +260,7 @@ Partial Public Class TaxRateRegistrationForm
                         tBD.TIHOURT = SpdComm.GetCellValue_Integer(spd1_Main, iiRowS + .Fld(3).Dan, .Fld(3).Retu)
                         tBD.TRK_YMD = ""
                         tBD.MNT_YMD = ""
-                        tBD.INPMAN = FkCommon.gstrInpMan
+                        tBD.INPMAN = FK01.gstrInpMan
 
                         tBD.CNTER = -1
 
@@ -452,7 +452,7 @@ Partial Public Class TaxRateRegistrationForm
                                 ' Labels must keep the form code (cut to 3 characters) followed by
                                 ' ":" and the name; the delete button and the selection handler
                                 ' take the first 3 characters back as the key.
-                                KazeiCombo.SelectedItem.Text = StringUtilities.Com06_StrCut(.KAZEI, 3, "L", True) & ":" & .KAZEI_NM
+                                KazeiCombo.SelectedItem.Text = Com06.Com06_StrCut(.KAZEI, 3, "L", True) & ":" & .KAZEI_NM
                             End With
                         End If
                     End If
@@ -464,7 +464,7 @@ Partial Public Class TaxRateRegistrationForm
             strMsg = ex.Message & vbCrLf & vbCrLf & _st.GetMethod.ReflectedType.ToString() & vbCrLf & _st.GetMethod.Name
 
         Finally
-            FkCommon.FK01_FncToTopGamenEx(Handle, "")
+            FK01.FK01_FncToTopGamenEx(Handle, "")
             MyBase.Show()
             Enabled = True
 
@@ -522,13 +522,13 @@ Partial Public Class TaxRateRegistrationForm
                 tHd.KAZEI_RM = KazeiShortNameText.Text.Trim
 
                 tHd.ZEIBUN = 1
-                tHd.HUKBN = FkDefinitions.TaxPaymentKind.Kariuke
+                tHd.HUKBN = FKDef.TaxPaymentKind.Kariuke
 
                 tHd.BUGYO_I_ZEIKBN = Me.CommissionerTaxKindText.Text
                 tHd.DAIJIN_ZEIKBN = Me.MinisterTaxKindText.Text
 
                 tHd.KousinSiji = ConsumptionTaxRepository.enmKouSiji.Add
-                tHd.INPMAN = FkCommon.gstrInpMan
+                tHd.INPMAN = FK01.gstrInpMan
 
                 '課税区分明細マスタ(登録キー値に含まない項目)
                 Dim tBd As ConsumptionTaxRepository.KazeiDetail
@@ -546,7 +546,7 @@ Partial Public Class TaxRateRegistrationForm
                 If CType(_kazeiRepository.InsertOneMst(tHd, True, strMsg), Integer) < 0 Then Exit Sub
 
                 ' 追加データの反映
-                Me.KazeiCombo.AddList(StringUtilities.Com06_StrCut(tHd.KAZEI, 3, "L", True) & ":" & tHd.KAZEI_NM, tHd.KAZEI)
+                Me.KazeiCombo.AddList(Com06.Com06_StrCut(tHd.KAZEI, 3, "L", True) & ":" & tHd.KAZEI_NM, tHd.KAZEI)
 
                 ' 値を反映後、フォーカス設定
                 Me.ActiveControl = Me.KazeiCombo
@@ -589,7 +589,7 @@ Partial Public Class TaxRateRegistrationForm
                                "自端末または他端末で入力画面と商品登録を開いている場合は閉じてください。",
                                C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then Exit Sub
 
-            FkCommon.FK01_WriteOpeLog("削除", "課税区分: " & KazeiCombo.Text)
+            FK01.FK01_WriteOpeLog("削除", "課税区分: " & KazeiCombo.Text)
 
             If _kazeiRepository.DeleteOneMst(strKey, True, strMsg, -1) < 0 Then Exit Sub
 

@@ -4,7 +4,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class TaxRateRegistrationForm
-    Inherits TaxFormBase
+    Inherits FRM_COM01_001
 
     'デリゲート
     Public Delegate Sub AfterBgwKousinEventHandler(ByRef sender As Object)

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class TaxRateRegistrationForm
-    Inherits TaxFormBase
+    Inherits FRM_COM01_001
     '****************************************************************************
     ' 消費税率登録
     '

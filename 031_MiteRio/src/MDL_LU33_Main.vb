@@ -14,7 +14,7 @@ Module MDL_LU33_Main
     Public m_Joken As LedgerQueries.Joken
 
 
-    Public m_frmSyori As ProcessingForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     ''' <summary>
     ''' アプリケーションのメイン エントリ ポイントです。
@@ -54,11 +54,11 @@ Module MDL_LU33_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'AppFrameworkの各メンバー宣言
-                AppFramework.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ''本体の処理開始
-                If AppFramework.FK01_Initialize(True, strMsg) <> 0 Then Return
+                If FK01.FK01_Initialize(True, strMsg) <> 0 Then Return
                 ''操作ログ書き込み
-                AppFramework.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Using frmMain As New MonthlyLedgerForm
                     If frmMain.DialogResult = DialogResult.Abort Then
@@ -68,7 +68,7 @@ Module MDL_LU33_Main
                     End If
 
                 End Using
-                AppFramework.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
         Catch exp As System.Exception
             Dim trace As New StackTrace

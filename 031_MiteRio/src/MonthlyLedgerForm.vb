@@ -23,7 +23,7 @@ Public Class MonthlyLedgerForm
         Dim ErrMsg As String = ""
         Dim strIniReadBuff As String = ""
 
-        Dim typHanbInfo As New AppFramework.gtypHanbInfo
+        Dim typHanbInfo As New FK01.gtypHanbInfo
 
         Dim KessanYmd As String = ""
         Dim MsgStr As String = ""
@@ -36,7 +36,7 @@ Public Class MonthlyLedgerForm
             pnl1.Dock = DockStyle.Fill
 
             'ウィンドウ状態を設定
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
                 '読み込めた場合
                 If strIniReadBuff = CStr(FormWindowState.Maximized) Then
                     '最大化
@@ -44,18 +44,18 @@ Public Class MonthlyLedgerForm
                 Else
                     '最小化以外の時のみフォームサイズと位置を復元する
                     If strIniReadBuff <> CStr(FormWindowState.Minimized) Then
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
                             ' The text is converted implicitly to Integer. A non-numeric value
                             ' throws, and the Catch turns that into a message and an aborted form.
                             Me.Width = strIniReadBuff
                         End If
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
                             Me.Height = strIniReadBuff
                         End If
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
                             Me.Top = strIniReadBuff
                         End If
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniReadBuff) = 0 And strIniReadBuff <> "" Then
                             Me.Left = strIniReadBuff
                         End If
                     End If
@@ -63,14 +63,14 @@ Public Class MonthlyLedgerForm
             End If
 
             'プレビューあり
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Preview", strIniReadBuff) = 0 And strIniReadBuff = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strIniReadBuff) = 0 And strIniReadBuff = "0" Then
                 ' Preview is on unless the file holds exactly "0", so a missing key turns it on.
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppFramework.gstrPgID & "_" & AppFramework.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' Initialize must come before ReadIni so saved settings override the defaults. Both
             ' must come before the tax combo is set from m_Joken below.
@@ -92,14 +92,14 @@ Public Class MonthlyLedgerForm
             End If
             ' Permissions and executable paths for both ledger programs are fixed at start-up and
             ' used on double-click. A failure that returns a message aborts the form.
-            If AppFramework.FK01_GetKengen(C_URIDAI_PGID, AppFramework.gstrInpMan, m_nKyokaKbn_UriDai, ErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_URIDAI_PGID, FK01.gstrInpMan, m_nKyokaKbn_UriDai, ErrMsg) <> 0 Then
                 Exit Sub
             End If
-            Call Com05.Com05_PathBuild(AppFramework.gstrExeDirNm, C_URIDAI_EXENAME, m_exePath_UriDai)
-            If AppFramework.FK01_GetKengen(C_SIRDAI_PGID, AppFramework.gstrInpMan, m_nKyokaKbn_SirDai, ErrMsg) <> 0 Then
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_URIDAI_EXENAME, m_exePath_UriDai)
+            If FK01.FK01_GetKengen(C_SIRDAI_PGID, FK01.gstrInpMan, m_nKyokaKbn_SirDai, ErrMsg) <> 0 Then
                 Exit Sub
             End If
-            Call Com05.Com05_PathBuild(AppFramework.gstrExeDirNm, C_SIRDAI_EXENAME, m_exePath_SirDai)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_SIRDAI_EXENAME, m_exePath_SirDai)
 
             ' Setting the index raises SelectedIndexChanged, which sets the labels and master type
             ' for the first ledger type and clears both code boxes.
@@ -107,10 +107,10 @@ Public Class MonthlyLedgerForm
 
             typHanbInfo.Initialize()
 
-            Call AppFramework.FK01_CalcKessanYmd(Now.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), KessanYmd)
+            Call FK01.FK01_CalcKessanYmd(Now.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo), KessanYmd)
             ' The fiscal period is used only when FK01_GetHanbInfo returns 0 with no message.
             ' Otherwise the current calendar month is shown.
-            If AppFramework.FK01_GetHanbInfo(KessanYmd, typHanbInfo, MsgStr) = 0 And MsgStr = "" Then
+            If FK01.FK01_GetHanbInfo(KessanYmd, typHanbInfo, MsgStr) = 0 And MsgStr = "" Then
                 txtKikanFr.Text = typHanbInfo.FROM_YMD
                 txtKikanTo.Text = typHanbInfo.TO_YMD
             Else
@@ -169,7 +169,7 @@ Public Class MonthlyLedgerForm
 
         Try
             '起動PG登録処理を行う
-            If AppFramework.FK01_UpdateActivePG(AppFramework.gstrPgID, Me.Handle, ErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, ErrMsg) < 0 Then
                 ' A negative return ends loading with FK01_UpdateActivePG's message and switches
                 ' the form to InitErr.
                 Exit Sub
@@ -205,21 +205,21 @@ Public Class MonthlyLedgerForm
     ''' </remarks>
     Private Sub FRM_LU33_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
-        AppFramework.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         ' The restore compares the saved state with CStr of the enum, which in VB is its number,
         ' so the value must stay numeric. Size and position are saved in every state but restored
         ' only when the saved state was neither maximized nor minimized.
-        Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-        Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         If chkPreview.Checked Then
-            Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
         Call WriteIni()
 
@@ -351,7 +351,7 @@ Public Class MonthlyLedgerForm
                 Exit Sub
             End If
 
-            AppFramework.FK01_WriteOpeLog("集計", "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & _
+            FK01.FK01_WriteOpeLog("集計", "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & _
                                   ", 請求先コード: " & txtCdFr.Text & " ～ " & txtCdTo.Text)
 
             'ｽﾌﾟﾚｯﾄﾞにフォーマット設定
@@ -369,7 +369,7 @@ Public Class MonthlyLedgerForm
                 spdMain.Sheets.RemoveAt(1)
             Next
             '処理中画面表示
-            m_frmSyori = New ProcessingForm(Me, True, _
+            m_frmSyori = New FRM_COM09_001(Me, True, _
                             New String() {"データ取得中", "データ加工中", "データ表示中"})
             ' The bar starts with one step. GetData sets it to three once the ledger type is
             ' known.
@@ -408,7 +408,7 @@ Public Class MonthlyLedgerForm
             End If
 
             '操作メッセージボックスを表示していれば閉じる
-            Call AppFramework.FK01_FncToTopGamen(Me.Handle, ErrMsg)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, ErrMsg)
 
             m_frmSyori.Close()
             m_frmSyori = Nothing
@@ -426,7 +426,7 @@ Public Class MonthlyLedgerForm
         Finally
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Call AppFramework.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -936,7 +936,7 @@ CONTINUE_FOR:
             ' least one row.
             row("TOTAL_FL") = enmTotal_Fl.Total
             row("CD") = ""
-            row("RM") = "＊ " & AppFramework.gstrKaiRyk & "計 ＊"
+            row("RM") = "＊ " & FK01.gstrKaiRyk & "計 ＊"
             row("MONTH") = ""
             row("KIKAN") = ""
             row("URISIR_KIN") = dTotal_UriSirKin_T
@@ -1029,14 +1029,14 @@ CONTINUE_FOR:
                 If CInt(dt.Rows(intLoop).Item("TOTAL_FL")) = enmTotal_Fl.Total Then
 
                     '全集計行に背景色を設定
-                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).BackColor = AppFramework.gcolorGokeiBack
-                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).ForeColor = AppFramework.gcolorGokeiFore
+                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
 
                 ElseIf CInt(dt.Rows(intLoop).Item("TOTAL_FL")) = enmTotal_Fl.Toksk_Total Then
 
                     '集計行に背景色を設定
-                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).BackColor = AppFramework.gcolorLightBlue
-                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).ForeColor = AppFramework.gcolorGokeiFore
+                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
+                    spdMain.ActiveSheet.Cells(sht_u.RowCount - 1, 0, sht_u.RowCount - 1, sht_u.ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
 
                 End If
 
@@ -1200,14 +1200,14 @@ CONTINUE_FOR:
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            AppFramework.FK01_WriteOpeLog("印刷", "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & _
+            FK01.FK01_WriteOpeLog("印刷", "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & _
                                   ", 請求先コード: " & txtCdFr.Text & " ～ " & txtCdTo.Text)
 
             Dim strIniReadBuff As String = ""
             Dim dataIsExists As Boolean = False
             Dim wChkPrnName As String = ""
 
-            Call Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strIniReadBuff)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strIniReadBuff)
             'プリンタセット
             Dim strPrinterName As String = ""
             strPrinterName = Com02.Com02_CheckWanPrinter(strIniReadBuff, wChkPrnName, dataIsExists)
@@ -1224,14 +1224,14 @@ CONTINUE_FOR:
             End If
             ' The Windows default printer is switched for this run. Finally restores
             ' gstrDefaultPrinterNm on every exit path, including the early ones.
-            Call AppFramework.FK01_SetDefaultPrinter(strPrinterName)
+            Call FK01.FK01_SetDefaultPrinter(strPrinterName)
 
             ' False means the Excel sheet-name cell is not written for print output.
             If PrintCommon(False, ErrMsg) < 0 Then
                 Exit Sub
             End If
             'プレビュー画面にプリンタ名を渡す
-            Dim prevIU As New FRM_COM01_Preview(C_XLS_SHEET_NM, AppFramework.gstrMyTmpDirNm & "\月次元帳", strPrinterName)
+            Dim prevIU As New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\月次元帳", strPrinterName)
             ' The document is fetched under the same name that PrintData passed to Report.Start.
             prevIU.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
             If chkPreview.Checked = True Then
@@ -1248,10 +1248,10 @@ CONTINUE_FOR:
             Exit Sub
         Finally
             '既定のプリンタに設定されているプリンタを戻す
-            Call AppFramework.FK01_SetDefaultPrinter(AppFramework.gstrDefaultPrinterNm)
+            Call FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Call AppFramework.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -1294,7 +1294,7 @@ CONTINUE_FOR:
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            AppFramework.FK01_WriteOpeLog("エクセル", "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & _
+            FK01.FK01_WriteOpeLog("エクセル", "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & _
                                   ", 請求先コード: " & txtCdFr.Text & " ～ " & txtCdTo.Text)
 
             'プリント条件文字列を作る
@@ -1321,7 +1321,7 @@ CONTINUE_FOR:
         Finally
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Call AppFramework.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -1353,13 +1353,13 @@ CONTINUE_FOR:
             PO_ErrMsg = ""
 
             'エクセルテンプレートファイルの存在を確認する
-            If Com05.Com05_CheckFileExist(AppFramework.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & AppFramework.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+                PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
             '処理MSG設定
-            m_frmSyori = New ProcessingForm(Me, True, New String() {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
             ' This progress form is closed below on success; on failure, the caller's Finally
             ' closes it.
             m_frmSyori.SetBarValue(1, 0, 0)
@@ -1392,7 +1392,7 @@ CONTINUE_FOR:
             End If
 
             '操作メッセージボックスを表示していれば閉じる
-            Call AppFramework.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
 
             m_frmSyori.Close()
             m_frmSyori = Nothing
@@ -1571,10 +1571,10 @@ CONTINUE_FOR:
             If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_CURRENCY, 0, -99999999999999.0, 99999999999999.0, True, ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, AppFramework.gKetaTANKA_SYOSU_DISP, -99999999999999.0, 99999999999999.0, True, ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -99999999999999.0, 99999999999999.0, True, ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
-            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, AppFramework.gKetaSUR_SYOSU_DISP, -99999999999999.0, 99999999999999.0, True, ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
+            If SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -99999999999999.0, 99999999999999.0, True, ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.UseRegional) <> 0 Then
                 Exit Try
             End If
 
@@ -1681,10 +1681,10 @@ CONTINUE_FOR:
                 End If
                 ' The arguments are positional and separated by single spaces, so their order is
                 ' part of the call.
-                strArgument = AppFramework.gstrKaiCd & " " & AppFramework.gstrInpMan & " " & AppFramework.gstrTanmatu & " " & AppFramework.gstrTanmatuName & " 0 " & strTokskCd & " " & strHizukeFr & " " & strHizukeTo & " " & nTokuiFl & " " & strJigyouCd & " " & m_Joken.ZeiSyutuHou
+                strArgument = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " 0 " & strTokskCd & " " & strHizukeFr & " " & strHizukeTo & " " & nTokuiFl & " " & strJigyouCd & " " & m_Joken.ZeiSyutuHou
 
                 'パラメータで起動されたフォームオブジェクトの有無をチェック
-                nRtn = AppFramework.FK01_FncCheckHyojiPG(C_URIDAI_PGID, nParentHandle, ErrMsg)
+                nRtn = FK01.FK01_FncCheckHyojiPG(C_URIDAI_PGID, nParentHandle, ErrMsg)
                 If nRtn < 0 Then
                     Exit Sub
                 Else
@@ -1703,7 +1703,7 @@ CONTINUE_FOR:
                 wBlnFrmNew = False
                 ' A positive return means the program is registered from another terminal, named
                 ' in strParentPGID. A negative one keeps the message set by FK01_FncEntry_PGID.
-                nRtn = AppFramework.FK01_FncEntry_PGID(C_URIDAI_PGID, strArgument2, strParentPGID, ErrMsg, wBlnFrmNew)
+                nRtn = FK01.FK01_FncEntry_PGID(C_URIDAI_PGID, strArgument2, strParentPGID, ErrMsg, wBlnFrmNew)
                 If nRtn <> 0 Then
                     If nRtn > 0 Then
                         ErrMsg = "他の端末で 『" & strParentPGID & "』 が起動されているため、" & vbCrLf & _
@@ -1751,9 +1751,9 @@ CONTINUE_FOR:
                 Else
                     nTokuiFl = 0
                 End If
-                strArgument = AppFramework.gstrKaiCd & " " & AppFramework.gstrInpMan & " " & AppFramework.gstrTanmatu & " " & AppFramework.gstrTanmatuName & " 0 " & strTokskCd & " " & strHizukeFr & " " & strHizukeTo & " " & nTokuiFl & " " & strJigyouCd & " " & m_Joken.ZeiSyutuHou
+                strArgument = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " 0 " & strTokskCd & " " & strHizukeFr & " " & strHizukeTo & " " & nTokuiFl & " " & strJigyouCd & " " & m_Joken.ZeiSyutuHou
                 'パラメータで起動されたフォームオブジェクトの有無をチェック
-                nRtn = AppFramework.FK01_FncCheckHyojiPG(C_SIRDAI_PGID, nParentHandle, ErrMsg)
+                nRtn = FK01.FK01_FncCheckHyojiPG(C_SIRDAI_PGID, nParentHandle, ErrMsg)
                 If nRtn < 0 Then
                     Exit Sub
                 Else
@@ -1768,7 +1768,7 @@ CONTINUE_FOR:
                 strArgument2 = ""
                 strParentPGID = ""
                 wBlnFrmNew = False
-                nRtn = AppFramework.FK01_FncEntry_PGID(C_SIRDAI_PGID, strArgument2, strParentPGID, ErrMsg, wBlnFrmNew)
+                nRtn = FK01.FK01_FncEntry_PGID(C_SIRDAI_PGID, strArgument2, strParentPGID, ErrMsg, wBlnFrmNew)
                 If nRtn <> 0 Then
                     If nRtn > 0 Then
                         ErrMsg = "他の端末で 『" & strParentPGID & "』 が起動されているため、" & vbCrLf & _
@@ -1855,14 +1855,14 @@ CONTINUE_FOR:
             strSql += "   HWND <> 0 AND "
             ' Single quotes are doubled so the values cannot close the SQL string literal.
             strSql += "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSql += "   TANID = '" & Replace(AppFramework.gstrTanmatu, "'", "''") & "' AND "
-            strSql += "   KAISYA_CD = '" & Replace(AppFramework.gstrKaiCd, "'", "''") & "' "
+            strSql += "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSql += "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             'データセットを初期化
             typDs = New DataSet
 
             'SQL実行
-            nRet = AppFramework.gcnnMain.ExecuteAdapter(strSql, typDs, "")
+            nRet = FK01.gcnnMain.ExecuteAdapter(strSql, typDs, "")
             If nRet < 0 Then
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Try
@@ -1913,7 +1913,7 @@ CONTINUE_FOR:
                 'DBから読み込んだデータを印字する。
                 m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
 
-                .FileName = AppFramework.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                 'オープン
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Speed, C_XLS_SHEET_NM)
@@ -1924,8 +1924,8 @@ CONTINUE_FOR:
                 'シート番号指定、ページ範囲指定
                 .Page.Repeat(1, m_Design_PageRow)
 
-                .Cell("**会社コード", 0, 0).Value = AppFramework.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppFramework.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken
                 .Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
@@ -2098,8 +2098,8 @@ CONTINUE_FOR:
 
                 ' The header cells are written for every new page with the same values as in
                 ' PrintData, so the two sets must be changed together.
-                .Cell("**会社コード", 0, 0).Value = AppFramework.gstrKaiCd
-                .Cell("**会社略名", 0, 0).Value = AppFramework.gstrKaiRyk
+                .Cell("**会社コード", 0, 0).Value = FK01.gstrKaiCd
+                .Cell("**会社略名", 0, 0).Value = FK01.gstrKaiRyk
                 .Cell("**条件", 0, 0).Value = m_prtJoken
                 .Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
@@ -2225,14 +2225,14 @@ CONTINUE_FOR:
         Try
 
             '税表示
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "ZeiSyutuHou", strIniReadBuff) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZeiSyutuHou", strIniReadBuff) = 0 Then
                 ' A value that is present but not numeric makes CInt throw. ReadIni then shows the
                 ' error and returns -1, and the settings after this one are not read.
                 m_Joken.ZeiSyutuHou = CInt(strIniReadBuff)
             End If
 
             '除外金額
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", strIniReadBuff) = 0 And strIniReadBuff = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", strIniReadBuff) = 0 And strIniReadBuff = "0" Then
                 ' Jogai_Hassei0 and Jogai_All0 are on unless the file holds "0". The start, end
                 ' and paging settings are off unless it holds "1". A missing file therefore turns
                 ' on the two activity filters.
@@ -2240,24 +2240,24 @@ CONTINUE_FOR:
             Else
                 m_Joken.Jogai_Hassei0 = True
             End If
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_StartZan0", strIniReadBuff) = 0 And strIniReadBuff = "1" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_StartZan0", strIniReadBuff) = 0 And strIniReadBuff = "1" Then
                 m_Joken.Jogai_StartZan0 = True
             Else
                 m_Joken.Jogai_StartZan0 = False
             End If
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_EndZan0", strIniReadBuff) = 0 And strIniReadBuff = "1" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_EndZan0", strIniReadBuff) = 0 And strIniReadBuff = "1" Then
                 m_Joken.Jogai_EndZan0 = True
             Else
                 m_Joken.Jogai_EndZan0 = False
             End If
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", strIniReadBuff) = 0 And strIniReadBuff = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", strIniReadBuff) = 0 And strIniReadBuff = "0" Then
                 m_Joken.Jogai_All0 = False
             Else
                 m_Joken.Jogai_All0 = True
             End If
 
 
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jisya", strIniReadBuff) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jisya", strIniReadBuff) = 0 Then
                 ' The stored text is converted straight to JisyaSyuturyoku, so WriteIni must keep
                 ' writing the enum's numeric value.
                 m_Joken.Jisya = CType(strIniReadBuff, JisyaSyuturyoku)
@@ -2267,7 +2267,7 @@ CONTINUE_FOR:
 
             '請求先ごとに改ページするか
 
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "KaiPage", strIniReadBuff) = 0 And strIniReadBuff = "1" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiPage", strIniReadBuff) = 0 And strIniReadBuff = "1" Then
                 m_Joken.KaiPage = True
             Else
                 m_Joken.KaiPage = False
@@ -2303,36 +2303,36 @@ CONTINUE_FOR:
         Try
             ' The combo index is saved, not the enum value, so the item order and genmZeiSansyutu
             ' must stay aligned for ReadIni and the constructor.
-            Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "ZeiSyutuHou", cboZeiSyutuHou.SelectedIndex)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZeiSyutuHou", cboZeiSyutuHou.SelectedIndex)
 
             '除外金額
             If m_Joken.Jogai_Hassei0 = True Then
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "1")
             Else
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_Hassei0", "0")
             End If
             If m_Joken.Jogai_StartZan0 = True Then
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_StartZan0", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_StartZan0", "1")
             Else
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_StartZan0", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_StartZan0", "0")
             End If
             If m_Joken.Jogai_EndZan0 = True Then
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_EndZan0", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_EndZan0", "1")
             Else
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_EndZan0", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_EndZan0", "0")
             End If
             If m_Joken.Jogai_All0 = True Then
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "1")
             Else
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "0")
             End If
 
-            Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "Jisya", m_Joken.Jisya)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jisya", m_Joken.Jisya)
 
             If m_Joken.KaiPage = True Then
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "KaiPage", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiPage", "1")
             Else
-                Call Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "KaiPage", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiPage", "0")
             End If
 
             nRtn = 0

@@ -109,30 +109,30 @@ Public Class BillingTrendForm
 
             ' Size and position are restored only for a normal window. A saved minimized state is
             ' ignored, so the form never opens minimized.
-            If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 And strWk <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 And strWk <> "" Then
                 If strWk = CStr(FormWindowState.Maximized) Then      '保存前の状態が最大化なら元に戻す
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strWk <> CStr(FormWindowState.Minimized) Then
                     'ウインドウの幅
-                    If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 And strWk <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 And strWk <> "" Then
                         Me.Width = CInt(strWk)
                     End If
                     'ウインドウの高さ
-                    If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = 0 And strWk <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = 0 And strWk <> "" Then
                         Me.Height = CInt(strWk)
                     End If
                     'ウインドウの上位置
-                    If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = 0 And strWk <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = 0 And strWk <> "" Then
                         Me.Top = CInt(strWk)
                     End If
                     'ウインドウの左位置
-                    If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = 0 And strWk <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = 0 And strWk <> "" Then
                         Me.Left = CInt(strWk)
                     End If
                 End If
             End If
             'プレビュー
-            If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", strWk) = 0 And strWk = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strWk) = 0 And strWk = "0" Then
                 chkPreview.Checked = False
             Else
                 ' Preview is on unless the saved value is exactly "0". A missing key or an
@@ -140,7 +140,7 @@ Public Class BillingTrendForm
                 chkPreview.Checked = True
             End If
 
-            m_ExcelTemplateNm = "FkHb_ListFmt" + AppContext.gstrPgID + "_" + AppContext.gstrPgNm + ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" + FK01.gstrPgID + "_" + FK01.gstrPgNm + ".xlsx"
 
             Call pnl1.SendToBack()
             Call pnlFoot.SendToBack()
@@ -159,7 +159,7 @@ Public Class BillingTrendForm
             pnlTokskInfo.Visible = False
             'セレクト文字列の取得
             Call cboNyukinGrpKbn.Items.Clear()
-            Call ComboHelper.FK04_SetCombo_NyukinGrp(True, strMsg, cboNyukinGrpKbn)
+            Call FK04.FK04_SetCombo_NyukinGrp(True, strMsg, cboNyukinGrpKbn)
             cboNyukinGrpKbn.SelectedIndex = 0
 
             ClientCodeBox.Text = ""
@@ -218,16 +218,16 @@ Public Class BillingTrendForm
 
             ' A failure here exits with the message this call returned, so the form goes to
             ' InitErr.
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, strMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsg) < 0 Then Exit Sub
 
-            Call ControlHelper.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' Four start-up parameters mean the screen was opened from another program. Index 2
             ' holds the payment group, index 3 holds the closing To date, and the search runs at
             ' once.
-            If AppContext.gstrAddParam.Length = 4 Then
+            If FK01.gstrAddParam.Length = 4 Then
 
-                ComboHelper.FK04_GetComboSelectIndex(Me.cboNyukinGrpKbn, AppContext.gstrAddParam(2), True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(Me.cboNyukinGrpKbn, FK01.gstrAddParam(2), True, 0, 1)
 
                 ' Cleared so the search covers the whole payment group passed in, not a previously
                 ' saved client.
@@ -235,7 +235,7 @@ Public Class BillingTrendForm
                 Me.ClientCodeBox.CdCheck()
 
                 If MDL_LU14_Main.m_Joken.SimeYmd_From <> "" Then Me.txtSimeDate_From.Text = MDL_LU14_Main.m_Joken.SimeYmd_From
-                Me.txtSimeDate_To.Text = DateFormat.Com06_99toDD(AppContext.gstrAddParam(3))
+                Me.txtSimeDate_To.Text = Com06.Com06_99toDD(FK01.gstrAddParam(3))
 
                 Call SubChangeMode(MyMode.Init)
                 Call btnSearch_Click(Nothing, Nothing)
@@ -277,20 +277,20 @@ Public Class BillingTrendForm
     ''' </summary>
     Private Sub FRM_LU14_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
-        Call AppContext.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         'ウインドのステータス保存
-        Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         'プレビュー表示
         If chkPreview.Checked Then
-            Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         Me.WriteIni()
@@ -300,7 +300,7 @@ Public Class BillingTrendForm
 
         ' F1 is ignored while a drop-down is open or while the form is disabled by a running
         ' search or print, so a second search cannot start on top of the first.
-        If ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
 
         If Me.Enabled = False Then Exit Sub
 
@@ -407,7 +407,7 @@ Public Class BillingTrendForm
                 strHyoji &= "入金グループ: " & Me.cboNyukinGrpKbn.Text & ", "
             End If
 
-            AppContext.FK01_WriteOpeLog("検索", strHyoji & "締切日範囲: " & Me.txtSimeDate_From.Text & " ～ " & Me.txtSimeDate_To.Text)
+            FK01.FK01_WriteOpeLog("検索", strHyoji & "締切日範囲: " & Me.txtSimeDate_From.Text & " ～ " & Me.txtSimeDate_To.Text)
 
             spdBody.Visible = False
 
@@ -419,7 +419,7 @@ Public Class BillingTrendForm
             BillingTrendQueries.m_tokskTbl = Nothing
 
             ' Bar 0 counts data rows in ReadData, and bar 1 counts clients in ShowData.
-            MDL_LU14_Main.m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            MDL_LU14_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
 
             intRet = ReadData()
             If intRet < 0 Then Exit Try
@@ -442,7 +442,7 @@ Public Class BillingTrendForm
             spdBody.ActiveSheet.SetActiveCell(0, 0)
             spdBody.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            intRet = AppContext.FK01_FncToTopGamen(Me.Handle, strMsg)
+            intRet = FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
 
             Call MDL_LU14_Main.m_frmSyori.Close()
             MDL_LU14_Main.m_frmSyori = Nothing
@@ -463,7 +463,7 @@ Public Class BillingTrendForm
 
                 ' On success the progress form is already closed and set to Nothing, so this
                 ' repeat call throws. The empty Catch absorbs that.
-                intRet = AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                intRet = FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 Call MDL_LU14_Main.m_frmSyori.Close()
                 MDL_LU14_Main.m_frmSyori = Nothing
@@ -510,11 +510,11 @@ Public Class BillingTrendForm
 
             If Me.ClientCodeBox.Text.Trim <> "" Then
 
-                Call ClientMaster.FK02_Search_Toksk(Me.ClientCodeBox.Text.Trim, False, ClientMaster.UsageFlag.SiyoAll, "", 0, 0)
+                Call FK02.FK02_Search_Toksk(Me.ClientCodeBox.Text.Trim, False, FK02.UsageFlag.SiyoAll, "", 0, 0)
 
                 ' Clients whose closing type is Tudo are rejected. This path jumps out through
                 ' Finally, which shows the message.
-                If ClientMaster.gusrFK02_Toksk.SIME_TYPE = FKDef.genmSimeType.Tudo Then
+                If FK02.gusrFK02_Toksk.SIME_TYPE = FKDef.genmSimeType.Tudo Then
                     strMsg = "締切タイプが都度請求の得意先は指定できません。"
                     GoTo Exit_Function
                 End If
@@ -601,7 +601,7 @@ Exit_Function:
 
             SqlSTR = BillingTrendQueries.MakeSQL_SimeSyutoku()
 
-            cErr = AppContext.gcnnMain.ExecuteAdapter(SqlSTR, WorkDs, "")
+            cErr = FK01.gcnnMain.ExecuteAdapter(SqlSTR, WorkDs, "")
 
             If cErr <> 0 Then
 
@@ -847,7 +847,7 @@ Exit_Function:
                         Dim WorkRow As DataRow = BillingTrendQueries.TrendDataSet.Tables(intKey).Rows(intR)
 
                         'データ表示
-                        .Cells(intR, enmCol.SimeYmd).Value = DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(WorkRow("SIME_YMD")).Trim))
+                        .Cells(intR, enmCol.SimeYmd).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(WorkRow("SIME_YMD")).Trim))
                         .Cells(intR, enmCol.Zenkai).Value = CDec(WorkRow("ZENZAN"))
                         .Cells(intR, enmCol.KonkaiNyu).Value = CDec(WorkRow("NYU_KIN"))
                         .Cells(intR, enmCol.Kurikosi).Value = CDec(WorkRow("KURIKOSI"))
@@ -1038,9 +1038,9 @@ Exit_Function:
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            If IniFile.Com05_CheckFileExist((AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm), False) <> 0 Then
+            If Com05.Com05_CheckFileExist((FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm), False) <> 0 Then
                 strMsg = "デザインファイルがありません" &
-                  vbCrLf & "(" & AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
+                  vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
@@ -1054,13 +1054,13 @@ Exit_Function:
                 strHyoji &= "入金グループ: " & cboNyukinGrpKbn.Text & ", "
             End If
 
-            AppContext.FK01_WriteOpeLog("印刷", strHyoji & "締切日範囲: " & Me.txtSimeDate_From.Text & " ～ " & Me.txtSimeDate_To.Text)
+            FK01.FK01_WriteOpeLog("印刷", strHyoji & "締切日範囲: " & Me.txtSimeDate_From.Text & " ～ " & Me.txtSimeDate_To.Text)
 
             strPrinterNm = cboPrinter.SelectedItem.Text
 
             ' Changes the system default printer for the print job. Finally always restores the
             ' stored default.
-            Call AppContext.FK01_SetDefaultPrinter(strPrinterNm)
+            Call FK01.FK01_SetDefaultPrinter(strPrinterNm)
 
             ' False means no sheet-break name is written, because that cell is only for Excel
             ' output.
@@ -1068,7 +1068,7 @@ Exit_Function:
 
             ' The document is fetched by the same sheet name that PrintData used when it started
             ' the report.
-            Dim PrintPrvw As New FRM_COM01_Preview(C_XLS_SHEET_NM, AppContext.gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, strPrinterNm)
+            Dim PrintPrvw As New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, strPrinterNm)
             PrintPrvw.SetDocument(Me.XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
             If chkPreview.Checked Then
@@ -1091,11 +1091,11 @@ Exit_Function:
 
         Finally
 
-            Call AppContext.FK01_SetDefaultPrinter(AppContext.gstrDefaultPrinterNm)
+            Call FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             Try
 
-                Dim intRet As Integer = AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                Dim intRet As Integer = FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 Call MDL_LU14_Main.m_frmSyori.Close()
                 MDL_LU14_Main.m_frmSyori = Nothing
@@ -1139,13 +1139,13 @@ Exit_Function:
                 strHyoji &= "入金グループ: " & cboNyukinGrpKbn.Text & ", "
             End If
 
-            AppContext.FK01_WriteOpeLog("エクセル", strHyoji & "締切日範囲: " & Me.txtSimeDate_From.Text & " ～ " & Me.txtSimeDate_To.Text)
+            FK01.FK01_WriteOpeLog("エクセル", strHyoji & "締切日範囲: " & Me.txtSimeDate_From.Text & " ～ " & Me.txtSimeDate_To.Text)
 
             Dim sbHeader As New System.Text.StringBuilder
             sbHeader.Length = 0
             sbHeader.AppendLine("請求先: " & Me.ClientCodeBox.Text & " " & Me.ClientNameLabel.Text)
             sbHeader.AppendLine("入金グループ: " & cboNyukinGrpKbn.SelectedItem.Text)
-            sbHeader.AppendLine("締切日範囲: " & DateFormat.Com06_DayFmt(Me.txtSimeDate_From.Text) & "～" & DateFormat.Com06_DayFmt(Me.txtSimeDate_To.Text))
+            sbHeader.AppendLine("締切日範囲: " & Com06.Com06_DayFmt(Me.txtSimeDate_From.Text) & "～" & Com06.Com06_DayFmt(Me.txtSimeDate_To.Text))
             'エクセル起動
             Call ExcelExporter.SetExceDirectOut(Me, C_XLS_SHEET_NM, Me.spdBody, sbHeader, strMsg)
 
@@ -1160,7 +1160,7 @@ Exit_Function:
 
             Try
 
-                Dim intRet As Integer = AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                Dim intRet As Integer = FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 Call MDL_LU14_Main.m_frmSyori.Close()
                 MDL_LU14_Main.m_frmSyori = Nothing
@@ -1196,10 +1196,10 @@ Exit_Function:
             Dim blnNot As Boolean = False
 
             'iniファイルにプリンタ名が設定されていればiniのプリンタ名
-            Call IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, MDL_LU14_Main.m_iniKeyPrinterNm, strPrinterNm)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, MDL_LU14_Main.m_iniKeyPrinterNm, strPrinterNm)
 
             Dim strCheckedPrinter As String = ""
-            strCheckedPrinter = PrinterHelper.Com02_CheckWanPrinter(strPrinterNm, strMsg, blnNot)
+            strCheckedPrinter = Com02.Com02_CheckWanPrinter(strPrinterNm, strMsg, blnNot)
             If strCheckedPrinter = "" Then
                 strCheckedPrinter = strMsg
                 If chkPreview.Checked = False And strCheckedPrinter = "" Then
@@ -1238,13 +1238,13 @@ Exit_Function:
 
             PO_ErrMsg = ""
 
-            If IniFile.Com05_CheckFileExist((AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm), False) <> 0 Then
+            If Com05.Com05_CheckFileExist((FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm), False) <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" &
-                  vbCrLf & "(" & AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
+                  vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
-            MDL_LU14_Main.m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            MDL_LU14_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
 
             Me.m_Design_StartRow = C_DSN_START_ROW
             Me.m_Design_ShtNm = C_XLS_SHEET_NM
@@ -1256,7 +1256,7 @@ Exit_Function:
             intRet = PrintData(PI_ForExcel)
             If intRet < 0 Then Exit Try
 
-            intRet = AppContext.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+            intRet = FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
 
             Call MDL_LU14_Main.m_frmSyori.Close()
             MDL_LU14_Main.m_frmSyori = Nothing
@@ -1301,7 +1301,7 @@ Exit_Function:
 
             Call MDL_LU14_Main.m_frmSyori.SetBarValue(CntMax, 0, 0)
 
-            xlsRep.FileName = AppContext.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm
+            xlsRep.FileName = FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm
 
             xlsRep.Report.Start(AdvanceSoftware.VBReport.ReportMode.Excel, C_XLS_SHEET_NM)
 
@@ -1355,7 +1355,7 @@ Exit_Function:
                     xlsRep.Cell("**消費税額", 0, intZansu).Attr.Format = "#,##0"
                     xlsRep.Cell("**今回請求額", 0, intZansu).Attr.Format = "#,##0"
 
-                    xlsRep.Cell("**請求締日", 0, intZansu).Value = DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(dt.Rows(intCnt)("SIME_YMD")).Trim))
+                    xlsRep.Cell("**請求締日", 0, intZansu).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(dt.Rows(intCnt)("SIME_YMD")).Trim))
                     xlsRep.Cell("**前回請求額", 0, intZansu).Value = dt.Rows(intCnt)("ZENZAN")
                     xlsRep.Cell("**今回入金額", 0, intZansu).Value = dt.Rows(intCnt)("NYU_KIN")
                     xlsRep.Cell("**繰越金額", 0, intZansu).Value = dt.Rows(intCnt)("KURIKOSI")
@@ -1458,13 +1458,13 @@ Exit_Function:
 
             ' A blank date leaves the cell empty instead of printing the caption with no date.
             If CStr(.Item("SEIQ_SIM_YMD")).Trim.Trim <> "" Then
-                xlsRep.Cell("**最終締切日", 0, 0).Value = "最終締切日　:　" & DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(.Item("SEIQ_SIM_YMD")).Trim))
+                xlsRep.Cell("**最終締切日", 0, 0).Value = "最終締切日　:　" & Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(.Item("SEIQ_SIM_YMD")).Trim))
             Else
                 xlsRep.Cell("**最終締切日", 0, 0).Value = ""
             End If
 
             If CStr(.Item("SEIQ_KAKUTEI_YMD")).Trim.Trim <> "" Then
-                xlsRep.Cell("**最終確定日", 0, 0).Value = "最終確定日　:　" & DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(.Item("SEIQ_KAKUTEI_YMD")).Trim))
+                xlsRep.Cell("**最終確定日", 0, 0).Value = "最終確定日　:　" & Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(.Item("SEIQ_KAKUTEI_YMD")).Trim))
             Else
                 xlsRep.Cell("**最終確定日", 0, 0).Value = ""
             End If
@@ -1555,7 +1555,7 @@ Exit_Function:
     End Function
 
     Private Sub XlsxReport1_Error(sender As Object, e As ReportErrorEventArgs) Handles XlsxReport1.Error
-        Call PrinterHelper.Com02_JudgeVBReportError(Me.XlsxReport1, e)
+        Call Com02.Com02_JudgeVBReportError(Me.XlsxReport1, e)
     End Sub
 
     ''' <summary>
@@ -1569,19 +1569,19 @@ Exit_Function:
 
         Try
 
-            If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "SeqskCd", strWk) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SeqskCd", strWk) = 0 Then
                 MDL_LU14_Main.m_Joken.SeqskCd = strWk.Trim
             Else
                 MDL_LU14_Main.m_Joken.SeqskCd = ""
             End If
 
-            If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "SimeYmd_From", strWk) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SimeYmd_From", strWk) = 0 Then
                 MDL_LU14_Main.m_Joken.SimeYmd_From = strWk.Trim
             Else
                 MDL_LU14_Main.m_Joken.SimeYmd_From = ""
             End If
 
-            If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "SimeYmd_To", strWk) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SimeYmd_To", strWk) = 0 Then
                 MDL_LU14_Main.m_Joken.SimeYmd_To = strWk.Trim
             Else
                 MDL_LU14_Main.m_Joken.SimeYmd_To = ""
@@ -1613,20 +1613,20 @@ Exit_Function:
 
         Try
 
-            Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "SeqskCd", Me.ClientCodeBox.Text)
-            Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "SimeYmd_From", Me.txtSimeDate_From.Text)
-            Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "SimeYmd_To", Me.txtSimeDate_To.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SeqskCd", Me.ClientCodeBox.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SimeYmd_From", Me.txtSimeDate_From.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SimeYmd_To", Me.txtSimeDate_To.Text)
 
             'プレビュー表示
             If chkPreview.Checked Then
-                Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
             Else
-                Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
             End If
 
             ' Uses the section name with "002" replaced by "001". InitPrinter reads this key the
             ' same way, so both must keep the same replacement.
-            Call IniFile.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
 
 
             intRet = 0
@@ -1666,23 +1666,23 @@ Exit_Function:
             Dim strCheckedPrinter As String
 
             '前回プリンタの設定
-            If IniFile.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strZenkaiPritner) = 0 And strZenkaiPritner <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strZenkaiPritner) = 0 And strZenkaiPritner <> "" Then
                 strPrinterNm = Trim(strZenkaiPritner)
             End If
             ' Gets the usable name for the saved printer. An empty result means the fallback below
             ' is used.
-            strCheckedPrinter = PrinterHelper.Com02_CheckWanPrinter(strPrinterNm, "", False)
+            strCheckedPrinter = Com02.Com02_CheckWanPrinter(strPrinterNm, "", False)
 
-            Dim PrinterList() As String = ComboHelper.FK04_GetPrinter(stwk)
+            Dim PrinterList() As String = FK04.FK04_GetPrinter(stwk)
             For intKey As Integer = 0 To PrinterList.Length - 1
 
                 Me.cboPrinter.AddList(PrinterList(intKey), PrinterList(intKey))
 
             Next
             If strCheckedPrinter <> "" Then
-                ComboHelper.FK04_GetComboSelectIndex(Me.cboPrinter, strCheckedPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(Me.cboPrinter, strCheckedPrinter, True, 0, 1)
             Else
-                ComboHelper.FK04_GetComboSelectIndex(Me.cboPrinter, stwk, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(Me.cboPrinter, stwk, True, 0, 1)
 
                 If Me.cboPrinter.SelectedIndex = -1 And Me.cboPrinter.Items.Count > 0 Then
                     Me.cboPrinter.SelectedIndex = 0
@@ -1745,8 +1745,8 @@ Exit_Function:
 
                             Me.ClientCodeLabel.Text = CStr(.Item("TOKSK_CD"))
                             Me.ClientNameDisplayLabel.Text = CStr(.Item("TOKSK_NM1")) & " " & CStr(.Item("TOKSK_NM2"))
-                            lblSeiqSimYmd.Text = DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(.Item("SEIQ_SIM_YMD"))))
-                            FixedDateLabel.Text = DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(.Item("SEIQ_KAKUTEI_YMD"))))
+                            lblSeiqSimYmd.Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(.Item("SEIQ_SIM_YMD"))))
+                            FixedDateLabel.Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(.Item("SEIQ_KAKUTEI_YMD"))))
                             BusinessNameLabel.Text = CStr(.Item("JIGYOU_RM"))
                             CollectionNameLabel.Text = CStr(.Item("KAISYU_NM"))
 
@@ -1796,8 +1796,8 @@ Exit_Function:
 
                     Me.ClientCodeLabel.Text = CStr(.Item("TOKSK_CD"))
                     Me.ClientNameDisplayLabel.Text = CStr(.Item("TOKSK_NM1")) & " " & CStr(.Item("TOKSK_NM2"))
-                    lblSeiqSimYmd.Text = DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(.Item("SEIQ_SIM_YMD"))))
-                    FixedDateLabel.Text = DateFormat.Com06_DayFmt(DateFormat.Com06_99toDD(CStr(.Item("SEIQ_KAKUTEI_YMD"))))
+                    lblSeiqSimYmd.Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(.Item("SEIQ_SIM_YMD"))))
+                    FixedDateLabel.Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(.Item("SEIQ_KAKUTEI_YMD"))))
                     BusinessNameLabel.Text = CStr(.Item("JIGYOU_RM"))
                     CollectionNameLabel.Text = CStr(.Item("KAISYU_NM"))
 
@@ -1865,10 +1865,10 @@ Exit_Function:
             strSQL &= "SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND " & vbCrLf
 
             '締切日範囲from
-            strSQL &= "SIME_YMD >= '" & Replace(DateFormat.Com06_DDto99(MDL_LU14_Main.m_Joken.SimeYmd_From), "'", "''") & "' AND " & vbCrLf
+            strSQL &= "SIME_YMD >= '" & Replace(Com06.Com06_DDto99(MDL_LU14_Main.m_Joken.SimeYmd_From), "'", "''") & "' AND " & vbCrLf
 
             '締切日範囲to
-            strSQL &= "SIME_YMD <= '" & Replace(DateFormat.Com06_DDto99(MDL_LU14_Main.m_Joken.SimeYmd_To), "'", "''") & "' " & vbCrLf
+            strSQL &= "SIME_YMD <= '" & Replace(Com06.Com06_DDto99(MDL_LU14_Main.m_Joken.SimeYmd_To), "'", "''") & "' " & vbCrLf
 
             ' Sums every planned entry of a client on the same close date, giving at most one row
             ' per date.
@@ -1878,7 +1878,7 @@ Exit_Function:
 
             ' Only a negative return counts as failure here. An empty result leaves every
             ' collection amount at 0.
-            If AppContext.gcnnMain.ExecuteAdapter(strSQL, m_ds, "KaisyuKin") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL, m_ds, "KaisyuKin") < 0 Then
 
                 PO_ErrMsg = "回収予定額の取得に失敗しました"
                 Exit Try

@@ -35,10 +35,10 @@ Module BillingTrendQueries
             strSQL.AppendLine(" M32.NYUKIN_GRP_KBN = '" & Replace(m_Joken.NyukinGrpKbn, "'", "''") & "' AND ")
         End If
         strSQL.AppendLine(" M32.TOKSK_CD = R12.SEQSK_CD AND ")
-        strSQL.AppendLine(" M32.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+        strSQL.AppendLine(" M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSQL.AppendLine(" INNER JOIN C06_DENKU AS C06 ON ")
         strSQL.AppendLine(" C06.DENKU_CD = R12.DENKU_CD AND ")
-        strSQL.AppendLine(" C06.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+        strSQL.AppendLine(" C06.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSQL.AppendLine("WHERE ")
         '請求先が指定されていれば条件に加える
         If m_Joken.SeqskCd <> "" Then
@@ -47,11 +47,11 @@ Module BillingTrendQueries
             strSQL.AppendLine(" R12.SEQSK_CD = '" & Replace(m_Joken.SeqskCd, "'", "''") & "' AND ")
         End If
         '開始締め年月日
-        strSQL.AppendLine(" R12.SEIQ_YMD >= '" & Replace(DateFormat.Com06_DDto99(m_Joken.SimeYmd_From), "'", "''") & "' AND ")
+        strSQL.AppendLine(" R12.SEIQ_YMD >= '" & Replace(Com06.Com06_DDto99(m_Joken.SimeYmd_From), "'", "''") & "' AND ")
         ' Both ends of the closing-date range are inclusive.
-        strSQL.AppendLine(" R12.SEIQ_YMD <= '" & Replace(DateFormat.Com06_DDto99(m_Joken.SimeYmd_To), "'", "''") & "' AND ")
+        strSQL.AppendLine(" R12.SEIQ_YMD <= '" & Replace(Com06.Com06_DDto99(m_Joken.SimeYmd_To), "'", "''") & "' AND ")
         strSQL.AppendLine(" C06.URIK_FUGO <> 0 AND ")
-        strSQL.AppendLine(" R12.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+        strSQL.AppendLine(" R12.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         ' GROUP BY has no aggregates, so it only collapses repeated billing rows into one row per
         ' party and date pair.
         strSQL.AppendLine("GROUP BY R12.SEQSK_CD, R12.SEIQ_YMD ")
@@ -125,15 +125,15 @@ Module BillingTrendQueries
             strSQL.AppendLine("LEFT JOIN M23_KAISYU AS M23 ON ")
             strSQL.AppendLine(" M23.KAISYU_CD = M32.KAISYU_CD1 AND ")
             strSQL.AppendLine(" M23.LINE_NO = 1 AND ")
-            strSQL.AppendLine(" M23.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M23.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             'マスタ結合 M20_JIGYOUSYO 事業所マスタ
             strSQL.AppendLine("LEFT JOIN M20_JIGYOUSYO AS M20 ON ")
             strSQL.AppendLine(" M20.JIGYOU_CD = M32.JIGYOU_CD AND ")
-            strSQL.AppendLine(" M20.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M20.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" M32.TOKSK_CD IN (" & tokskCdList & ") AND ")
-            strSQL.AppendLine(" M32.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine(" ORDER BY M32.TOKSK_CD ")
 
 
@@ -141,7 +141,7 @@ Module BillingTrendQueries
             ds = New DataSet
 
             'SQL実行
-            If AppContext.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "") < 0 Then
                 ' A negative ExecuteAdapter result is treated as failure.
                 PO_ErrMsg = "請求先の読み込みに失敗しました"
                 Exit Try
@@ -193,19 +193,19 @@ Module BillingTrendQueries
             'マスタ結合 M23_KAISYU 回収方法マスタ
             strSQL.AppendLine("LEFT JOIN M23_KAISYU AS M23 ON ")
             strSQL.AppendLine(" M23.KAISYU_CD = M32.KAISYU_CD1 AND ")
-            strSQL.AppendLine(" M23.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M23.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             'マスタ結合 M20_JIGYOUSYO 事業所マスタ
             strSQL.AppendLine("LEFT JOIN M20_JIGYOUSYO AS M20 ON ")
             strSQL.AppendLine(" M20.JIGYOU_CD = M32.JIGYOU_CD AND ")
-            strSQL.AppendLine(" M20.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M20.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" M32.SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND ")
             strSQL.AppendLine(" M32.OYA_FL = " & CStr(1) & " AND ")
-            strSQL.AppendLine(" M32.KAISYA_CD = '" & AppContext.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             'SQL実行
             ds = New DataSet
-            If AppContext.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "") <> 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "") <> 0 Then
                 Exit Try
             End If
 

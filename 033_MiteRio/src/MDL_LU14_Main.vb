@@ -25,7 +25,7 @@ Module MDL_LU14_Main
     ' 多重起動制御用
     Private m_mutex As System.Threading.Mutex
     '処理中ダイアログ
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     ' ユーザーのセットアップファイルにプリンタ項目名定義
     Public m_iniKeyPrinterNm As String = "ZenkaiPrinterName"
 
@@ -64,16 +64,16 @@ Module MDL_LU14_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             'PG_IDセット
-            AppContext.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             ' 共通モジュールの初期処理
-            If AppContext.FK01_Initialize(True, fstrMsg) <> 0 Then
+            If FK01.FK01_Initialize(True, fstrMsg) <> 0 Then
                 ' Exit Sub still runs Finally, so the mutex is released.
                 Exit Sub
             End If
 
             '操作記録出力
-            AppContext.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             ' メイン画面オープン
             Using frm As New BillingTrendForm
@@ -84,7 +84,7 @@ Module MDL_LU14_Main
             End Using
 
             '共通モジュールの終了処理
-            AppContext.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             Dim m As New System.Diagnostics.StackTrace

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class LotSlipEntryForm
-    Inherits FormCommonBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents orderNoHeaderLabel As System.Windows.Forms.Label
     Friend WithEvents maintenanceProgramIdLabel As System.Windows.Forms.Label

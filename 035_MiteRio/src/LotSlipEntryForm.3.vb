@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class LotSlipEntryForm
-    Inherits FormCommonBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     '------------------------------------------------------------------------------------------------

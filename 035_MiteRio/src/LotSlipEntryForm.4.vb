@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class LotSlipEntryForm
-    Inherits FormCommonBase
+    Inherits FRM_COM01_001
 
     ' Mode定義
 

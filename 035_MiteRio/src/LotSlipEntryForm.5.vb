@@ -1,6 +1,6 @@
 Imports System.Text
 Partial Public Class LotSlipEntryForm
-    Inherits FormCommonBase
+    Inherits FRM_COM01_001
 
 #Region "関数定義(既存処理)"
     ''' <summary>
@@ -64,7 +64,7 @@ Partial Public Class LotSlipEntryForm
             cERR = FK01.gcnnMain.ExecuteAdapter(SQL.ToString(), ds, "")
 
             'ERRチェック
-            If cERR <> Com01Def.Com01Err.Normal Then
+            If cERR <> Com01Def.Com01Err.Ok Then
                 ' Inv returns 15 and leaves PO_ErrMsg empty. Any other error returns -255 with a
                 ' message.
                 If cERR = Com01Def.Com01Err.Inv Then

@@ -1,5 +1,5 @@
 Partial Class LotSlipEntryForm
-    Inherits FormCommonBase
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''InitializeComponent() は、デザイナーのサポートに必要です。

@@ -69,9 +69,9 @@ Public Class LicenseAddExtendForm
                 Dim WorkDate As DateTime
                 ' The extension starts the day after the old expiry, e.g. an expiry on the 31st of
                 ' a month gives a start on the 1st of the next.
-                WorkDate = DateConverter.Com06_ToDate(LicenseService.m_usrKeyExtend.yukoLimitYmd_old, True)
+                WorkDate = Com06.Com06_ToDate(LicenseService.m_usrKeyExtend.yukoLimitYmd_old, True)
                 WorkDate = WorkDate.AddDays(1)
-                lblExt_StartYmd.Text = DateConverter.Com06_DayFmt(WorkDate.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                lblExt_StartYmd.Text = Com06.Com06_DayFmt(WorkDate.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
 
                 ' No key has been checked yet, so this only leaves the extend button disabled.
                 SetYukoLimit_Extend()
@@ -237,7 +237,7 @@ Public Class LicenseAddExtendForm
             If lblNew_Months_Mae.Visible = True Then
                 If lblNew_Months.Text <> "" Then
                     '開始年月日をセット
-                    WorkDate = DateConverter.Com06_ToDate(lblNew_StartYmd.Text, True)
+                    WorkDate = Com06.Com06_ToDate(lblNew_StartYmd.Text, True)
                     ' The expiry is the start plus the months minus one day, e.g. 12 months from
                     ' the 1st gives the last day of the previous month, a year on. AddMonths
                     ' clamps to the last day of the month, so a start on the 31st plus 1 month
@@ -245,7 +245,7 @@ Public Class LicenseAddExtendForm
                     WorkDate = WorkDate.AddMonths(CInt(lblNew_Months.Text))
 
                     WorkDate = WorkDate.AddDays(-1)
-                    lblNew_YukoLimitYmd.Text = DateConverter.Com06_DayFmt(WorkDate.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    lblNew_YukoLimitYmd.Text = Com06.Com06_DayFmt(WorkDate.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                     btnNew_License.Enabled = True
 
                     JyohoKbn = 0
@@ -393,13 +393,13 @@ Public Class LicenseAddExtendForm
             End If
 
             If lblExt_Months.Text <> "" Then
-                WorkDate = DateConverter.Com06_ToDate(lblExt_YukoLimitYmd_Old.Text, True)
+                WorkDate = Com06.Com06_ToDate(lblExt_YukoLimitYmd_Old.Text, True)
 
                 ' Months are added to the old expiry itself, not to the start shown in
                 ' lblExt_StartYmd, and no day is taken off.
                 WorkDate = WorkDate.AddMonths(CInt(lblExt_Months.Text))
 
-                lblExt_YukoLimitYmd.Text = DateConverter.Com06_DayFmt(WorkDate.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                lblExt_YukoLimitYmd.Text = Com06.Com06_DayFmt(WorkDate.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo))
 
                 btnExt_License.Enabled = True
 

@@ -92,7 +92,7 @@ Public Class LicenseForm
             Me.lblSelfUserID.Text = CStr(m_dsLicense.Tables(0).Rows(0)("SELF_USER_ID")).Trim()
 
             'データベース名表示
-            Me.stlblFuurouDBname.Text = CommonModule.gcnnMain.DatabaseNm
+            Me.stlblFuurouDBname.Text = FK01.gcnnMain.DatabaseNm
 
             'データ表示
             ShowData()

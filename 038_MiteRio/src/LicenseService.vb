@@ -27,7 +27,7 @@ Module LicenseService
 
         ' Returns 0 on success and -255 on any failure, with the reason in PO_ErrMsg.
         Dim strSQL As New StringBuilder()
-        Dim errStatus As DbDefinitions.Com01Err
+        Dim errStatus As Com01Def.Com01Err
         Dim ret As Integer = -255
 
         Try
@@ -39,8 +39,8 @@ Module LicenseService
                 Exit Try
             End If
 
-            m_fkServerName = CommonModule.gcnnMain.DBServerNm
-            m_fkDbName = CommonModule.gcnnMain.DatabaseNm
+            m_fkServerName = FK01.gcnnMain.DBServerNm
+            m_fkDbName = FK01.gcnnMain.DatabaseNm
 
             'DataSetの取得  
             strSQL.Length = 0
@@ -66,10 +66,10 @@ Module LicenseService
             errStatus = gcnnAmazon.ExecuteAdapter(strSQL.ToString(), m_dsLicense, "")
             ' Inv is treated as "no licenses". Any other nonzero status is a read failure.
             If errStatus <> 0 And
-               errStatus <> DbDefinitions.Com01Err.Inv Then
+               errStatus <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "ライセンスの取得に失敗しました"
                 Exit Try
-            ElseIf errStatus = DbDefinitions.Com01Err.Inv Then
+            ElseIf errStatus = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "ライセンス情報がありません"
                 Exit Try
             End If

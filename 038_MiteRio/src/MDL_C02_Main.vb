@@ -65,7 +65,7 @@ Module MDL_C02_Main
             End If
 
             'グローバル変数の設定 
-            gcnnMain = New DbConnection()
+            gcnnMain = New Com01()
             If gcnnMain.SetConnectionString("", gstrRegDirNm & "\MainDB.udl") < 0 Then
                 ErrMsg = gcnnMain.ErrorMessage
                 Exit Try

@@ -17,7 +17,7 @@ Module MDL_FK27_Amazon
 #End Region
     Private Const C_AZURE_PWD As String = "YOUR_PASSWORD" 'パスワードは暗号を外し
 
-    Public gcnnAmazon As DbConnection
+    Public gcnnAmazon As Com01
 
     Public CG_AMAZONINFO_SERVER As String = "license-db.example"
     Public CG_AMAZONINFO_DB As String = "AmazonInfo"
@@ -41,7 +41,7 @@ Module MDL_FK27_Amazon
         Try
 
             PO_ErrMsg = ""
-            gcnnAmazon = New DbConnection
+            gcnnAmazon = New Com01
 
             'SQL Serverへの接続情報を設定
             If gcnnAmazon.SetConnectionString(
@@ -57,7 +57,7 @@ Module MDL_FK27_Amazon
                 PO_ErrMsg = "ライセンス確認用情報への接続に失敗しました"
                 Return -100
             End If
-            gcnnAmazon.m_logDir = CommonModule.gstrMyLogDirNm
+            gcnnAmazon.m_logDir = FK01.gstrMyLogDirNm
 
             FK27_Connect_AmazonInfo = 0
 
@@ -130,9 +130,9 @@ Module MDL_FK27_Amazon
             PO_ds = New DataSet
             ' Inv is taken as no matching row, not as an error. Every other non-zero status fails
             ' with -255.
-            Dim st996 As DbDefinitions.Com01Err = gcnnAmazon.ExecuteAdapter(stSQL.ToString, PO_ds, "")
+            Dim st996 As Com01Def.Com01Err = gcnnAmazon.ExecuteAdapter(stSQL.ToString, PO_ds, "")
             If st996 <> 0 And
-               st996 <> DbDefinitions.Com01Err.Inv Then
+               st996 <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "ライセンス情報の取得に失敗しました"
                 Exit Function
             End If
@@ -140,7 +140,7 @@ Module MDL_FK27_Amazon
             '*********************************************************
             ' キーが存在しない場合は新規(更新)または解約済 
             '*********************************************************
-            If st996 = DbDefinitions.Com01Err.Inv Then
+            If st996 = Com01Def.Com01Err.Inv Then
                 ' A key that is not found returns 15, the same as an unused key below, so the
                 ' caller treats both as new or renewable.
                 Return 15
@@ -196,7 +196,7 @@ Module MDL_FK27_Amazon
     ) As Integer
 
         Dim stSQL As New StringBuilder()
-        Dim clsCom01 As DbConnection = Nothing
+        Dim clsCom01 As Com01 = Nothing
 
         FK27_Read_C01_TANMATU = -255
 
@@ -212,7 +212,7 @@ Module MDL_FK27_Amazon
             '************************************************
             ' 接続文字列を設定
             '************************************************
-            clsCom01 = New DbConnection
+            clsCom01 = New Com01
             '------------------------------------------------
             '0 or plus   ：正常終了
             '        -1  ：設定失敗(Open時Error)
@@ -313,8 +313,8 @@ Module MDL_FK27_Amazon
     ) As Integer
 
         Dim stSQL As New StringBuilder()
-        Dim clsCom01 As DbConnection = Nothing
-        Dim st996 As DbDefinitions.Com01Err, stRisId As String
+        Dim clsCom01 As Com01 = Nothing
+        Dim st996 As Com01Def.Com01Err, stRisId As String
 
         FK27_Insert_C01_TANMATU = -255
 
@@ -324,7 +324,7 @@ Module MDL_FK27_Amazon
             '************************************************
             ' 接続文字列を設定
             '************************************************
-            clsCom01 = New DbConnection
+            clsCom01 = New Com01
             '------------------------------------------------
             '0 or plus   ：正常終了
             '        -1  ：設定失敗(Open時Error)
@@ -368,7 +368,7 @@ Module MDL_FK27_Amazon
             End If
 
             ' Inv means the table has no rows, so the first terminal gets WS01.
-            If st996 = DbDefinitions.Com01Err.Inv Then
+            If st996 = Com01Def.Com01Err.Inv Then
                 stRisId = "WS01"
             Else
                 ' Strips WS, adds 1 and pads to two digits, e.g. WS09 becomes WS10. A remainder
@@ -473,7 +473,7 @@ Module MDL_FK27_Amazon
     ) As Integer
 
         Dim stSQL As New StringBuilder()
-        Dim clsCom01 As DbConnection = Nothing
+        Dim clsCom01 As Com01 = Nothing
 
         FK27_Update_C01_TANMATU = -255
 
@@ -483,7 +483,7 @@ Module MDL_FK27_Amazon
             '************************************************
             ' 接続文字列を設定
             '************************************************
-            clsCom01 = New DbConnection
+            clsCom01 = New Com01
             '------------------------------------------------
             '0 or plus   ：正常終了
             '        -1  ：設定失敗(Open時Error)

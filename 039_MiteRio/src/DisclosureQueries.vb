@@ -12,8 +12,8 @@ Imports MailKit
 Module DisclosureQueries
     '公開設定用DB構造体
     Structure gtypWRChoboKokai
-        Dim KOKAI_KBN As SharedDefinitions.DisclosureKbn   '公開区分
-        Dim STATUS As SharedDefinitions.genmWRStatus        '有効・無効
+        Dim KOKAI_KBN As FKDef.DisclosureKbn   '公開区分
+        Dim STATUS As FKDef.genmWRStatus        '有効・無効
         Dim T_KBN As String                     '取引区分
         Dim CHOBO_ID As String                  '帳簿ＩＤ
         Dim OYA_CHOBO_ID As String              '親帳簿ＩＤ
@@ -43,14 +43,14 @@ Module DisclosureQueries
         Dim TOKSK_USER_MAIL_2 As String
         Dim TOKSK_USER_MAIL_3 As String
         Dim TOKSK_MAIL_FL As Boolean
-        Dim TOKSK_SIYO_KBN As SharedDefinitions.genmWRRiyoKbn
+        Dim TOKSK_SIYO_KBN As FKDef.genmWRRiyoKbn
 
         '構造体の初期化
         Public Sub Initialize()
             ' A fresh record is unpublished, invalid and marked Skip, so SetToDataTable leaves it
             ' out until KOKAI_KBN is set to Kokai.
-            KOKAI_KBN = SharedDefinitions.DisclosureKbn.Hikokai
-            STATUS = SharedDefinitions.genmWRStatus.Muko
+            KOKAI_KBN = FKDef.DisclosureKbn.Hikokai
+            STATUS = FKDef.genmWRStatus.Muko
             T_KBN = ""
             CHOBO_ID = ""
             OYA_CHOBO_ID = ""
@@ -81,14 +81,14 @@ Module DisclosureQueries
             ' Mail defaults to needed, the same way the search query treats a document with no
             ' matching user row.
             TOKSK_MAIL_FL = True
-            TOKSK_SIYO_KBN = SharedDefinitions.genmWRRiyoKbn.All
+            TOKSK_SIYO_KBN = FKDef.genmWRRiyoKbn.All
         End Sub
     End Structure
 
     '検索条件
     Structure Joken
-        Dim KokaiKbn As SharedDefinitions.DisclosureKbn
-        Dim Status As SharedDefinitions.genmWRStatus
+        Dim KokaiKbn As FKDef.DisclosureKbn
+        Dim Status As FKDef.genmWRStatus
         Dim TorihikiKbn As String
         Dim HYmdFr As String
         Dim HYmdTo As String
@@ -109,8 +109,8 @@ Module DisclosureQueries
         Public Sub Initialize()
             ' The default search lists unpublished, valid documents. Because TeisiFukumu is False,
             ' it also keeps only users whose TOKSK_SIYO_KBN is '1'.
-            KokaiKbn = SharedDefinitions.DisclosureKbn.Hikokai
-            Status = SharedDefinitions.genmWRStatus.Yuko
+            KokaiKbn = FKDef.DisclosureKbn.Hikokai
+            Status = FKDef.genmWRStatus.Yuko
             TorihikiKbn = ""
             HYmdFr = ""
             HYmdTo = ""
@@ -168,7 +168,7 @@ Module DisclosureQueries
         stbSQL.AppendLine(" M29_TANTO ")
         stbSQL.AppendLine("WHERE ")
         ' Lists only staff of the company code in MainDatabase.gstrKaiCd, in code order.
-        stbSQL.AppendLine(" KAISYA_CD = '" + SqlText(MainDatabase.gstrKaiCd) + "' ")
+        stbSQL.AppendLine(" KAISYA_CD = '" + SqlText(FK01.gstrKaiCd) + "' ")
         stbSQL.AppendLine("ORDER BY ")
         stbSQL.AppendLine(" TAN_CD ")
 
@@ -195,7 +195,7 @@ Module DisclosureQueries
         stbSQL.AppendLine("WHERE ")
         ' <> '' also excludes NULL, so only customers with a portal user name appear.
         stbSQL.AppendLine(" WR_USER_NAME <> '' AND ")
-        stbSQL.AppendLine(" KAISYA_CD = '" + SqlText(MainDatabase.gstrKaiCd) + "' ")
+        stbSQL.AppendLine(" KAISYA_CD = '" + SqlText(FK01.gstrKaiCd) + "' ")
 
         stbSQL.AppendLine("ORDER BY ")
         stbSQL.AppendLine(" TOKSK_CD ")
@@ -254,13 +254,13 @@ Module DisclosureQueries
         ' this block closes the chain. That condition must stay last and always be present.
         With m_Joken
             '公開区分
-            If .KokaiKbn <> SharedDefinitions.DisclosureKbn.All Then
+            If .KokaiKbn <> FKDef.DisclosureKbn.All Then
                 ' The enum is written as its integer inside quotes, e.g. '1'. All adds no
                 ' condition.
                 stbSQL.AppendLine(" WR11.KOKAI_KBN = '" & CInt(.KokaiKbn) & "' AND ")
             End If
             '有効無効
-            If .Status <> SharedDefinitions.genmWRStatus.All Then
+            If .Status <> FKDef.genmWRStatus.All Then
                 stbSQL.AppendLine(" WR11.STATUS = '" & CInt(.Status) & "' AND ")
             End If
             '取引区分
@@ -326,16 +326,16 @@ Module DisclosureQueries
                 ' Both sides are lowered so the match ignores case whatever the collation, and N
                 ' marks the pattern as Unicode. A name that is blank after Trim adds no condition,
                 ' but the untrimmed text is what gets searched.
-                stbSQL.AppendLine(" (LOWER(WR11.T_NM1) LIKE LOWER (N'%" & DateFormatting.Com06_ForSql(.TNm_Like, False) & "%') OR ")
-                stbSQL.AppendLine("  LOWER(WR11.T_NM2) LIKE LOWER (N'%" & DateFormatting.Com06_ForSql(.TNm_Like, False) & "%')) AND ")
+                stbSQL.AppendLine(" (LOWER(WR11.T_NM1) LIKE LOWER (N'%" & Com06.Com06_ForSql(.TNm_Like, False) & "%') OR ")
+                stbSQL.AppendLine("  LOWER(WR11.T_NM2) LIKE LOWER (N'%" & Com06.Com06_ForSql(.TNm_Like, False) & "%')) AND ")
             End If
             'ファイル名
             If .FileNm_Like.Trim <> "" Then
-                stbSQL.AppendLine(" LOWER(WR11.DW_FILE_NM) LIKE LOWER (N'%" & DateFormatting.Com06_ForSql(.FileNm_Like, False) & "%') AND ")
+                stbSQL.AppendLine(" LOWER(WR11.DW_FILE_NM) LIKE LOWER (N'%" & Com06.Com06_ForSql(.FileNm_Like, False) & "%') AND ")
             End If
             'PG名
             If .PgNm_Like.Trim <> "" Then
-                stbSQL.AppendLine(" LOWER(WR11.PG_NM) LIKE LOWER ('%" & DateFormatting.Com06_ForSql(.PgNm_Like, False) & "%') AND ")
+                stbSQL.AppendLine(" LOWER(WR11.PG_NM) LIKE LOWER ('%" & Com06.Com06_ForSql(.PgNm_Like, False) & "%') AND ")
             End If
 
             '請求締日指定の場合
@@ -347,7 +347,7 @@ Module DisclosureQueries
         End With
 
         '契約IDが一致するものだけ
-        stbSQL.AppendLine("WR11.KEIYAKU_ID = '" & SqlText(MainDatabase.gunyWR_KEIYAKU_ID) & "' ")
+        stbSQL.AppendLine("WR11.KEIYAKU_ID = '" & SqlText(FK01.gunyWR_KEIYAKU_ID) & "' ")
         stbSQL.AppendLine("ORDER BY ")
         ' DESC puts 'tk' before 'in'. The qualified WR11.OYA_CHOBO_ID sorts by the stored column,
         ' not the substituted alias, so within a kind, documents with a blank parent sort after
@@ -371,8 +371,8 @@ Module DisclosureQueries
         ' These column names differ from those MakeSqlRead_WR returns, so the row must come from a
         ' table that uses them. CType of DBNull to String throws, so each column read must be
         ' non-null. T_YMD and DATA_NO are kept untrimmed.
-        PO_Struct.KOKAI_KBN = CType(r("KokaiKbn"), SharedDefinitions.DisclosureKbn)
-        PO_Struct.STATUS = CType(r("StatusFl"), SharedDefinitions.genmWRStatus)
+        PO_Struct.KOKAI_KBN = CType(r("KokaiKbn"), FKDef.DisclosureKbn)
+        PO_Struct.STATUS = CType(r("StatusFl"), FKDef.genmWRStatus)
         PO_Struct.T_KBN = CType(r("TorihikiKbn"), String).Trim
         PO_Struct.CHOBO_ID = CType(r("ChoboId"), String).Trim
         PO_Struct.OYA_CHOBO_ID = CType(r("OyaChoboId"), String).Trim
@@ -425,7 +425,7 @@ Module DisclosureQueries
         ' so none may be Nothing.
         For i As Integer = 0 To PI_list.Count - 1
             If PI_list.Item(i).KousinSiji <> MstDef.defKousin.Del Then
-                If PI_list.Item(i).KOKAI_KBN = SharedDefinitions.DisclosureKbn.Kokai Then
+                If PI_list.Item(i).KOKAI_KBN = FKDef.DisclosureKbn.Kokai Then
                 Else
                     Continue For
                 End If
@@ -480,7 +480,7 @@ Module DisclosureQueries
             ' The user is looked up within the current contract. If several rows match, the first
             ' is used.
             _StbSql.AppendLine(" UserName = '" & SqlText(PO_KosinRow.USER_NAME) & "' AND ")
-            _StbSql.AppendLine(" KEIYAKU_ID = '" & SqlText(MainDatabase.gunyWR_KEIYAKU_ID) & "' ")
+            _StbSql.AppendLine(" KEIYAKU_ID = '" & SqlText(FK01.gunyWR_KEIYAKU_ID) & "' ")
 
             If _fobjDS IsNot Nothing Then
                 _fobjDS.Dispose()
@@ -501,7 +501,7 @@ Module DisclosureQueries
             PO_KosinRow.TOKSK_USER_MAIL_2 = _fobjDS.Tables(0).Rows(0).Item("TOKSK_USER_MAIL_2").ToString.Trim
             PO_KosinRow.TOKSK_USER_MAIL_3 = _fobjDS.Tables(0).Rows(0).Item("TOKSK_USER_MAIL_3").ToString.Trim
             ' A NULL TOKSK_SIYO_KBN cannot be converted, ends in the Catch and returns -255.
-            PO_KosinRow.TOKSK_SIYO_KBN = CType(_fobjDS.Tables(0).Rows(0).Item("TOKSK_SIYO_KBN"), SharedDefinitions.genmWRRiyoKbn)
+            PO_KosinRow.TOKSK_SIYO_KBN = CType(_fobjDS.Tables(0).Rows(0).Item("TOKSK_SIYO_KBN"), FKDef.genmWRRiyoKbn)
 
             GetWRKokaiMailInfo = 0
         Catch ex As Exception
@@ -522,7 +522,7 @@ EndPath:
                                       ByRef PO_Mail1 As String,
                                       ByRef PO_Mail2 As String,
                                       ByRef PO_Mail3 As String,
-                                      ByRef PO_SiyoKbn As SharedDefinitions.genmWRRiyoKbn,
+                                      ByRef PO_SiyoKbn As FKDef.genmWRRiyoKbn,
                                       ByRef PO_ErrMsg As String) As Integer
         ' Same lookup and -255/0 convention as GetWRKokaiMailInfo, but for the login user. The
         ' outputs stay unchanged when the query fails or finds no row.
@@ -546,7 +546,7 @@ EndPath:
             ' registered.
             _StbSql.AppendLine(" UserRole = '0' AND ")
             _StbSql.AppendLine(" UserName = '" & SqlText(PI_UserName) & "' AND ")
-            _StbSql.AppendLine(" KEIYAKU_ID = '" & SqlText(MainDatabase.gunyWR_KEIYAKU_ID) & "' ")
+            _StbSql.AppendLine(" KEIYAKU_ID = '" & SqlText(FK01.gunyWR_KEIYAKU_ID) & "' ")
 
             If _fobjDS IsNot Nothing Then
                 _fobjDS.Dispose()
@@ -565,7 +565,7 @@ EndPath:
             PO_Mail1 = _fobjDS.Tables(0).Rows(0).Item("TOKSK_USER_MAIL_1").ToString.Trim
             PO_Mail2 = _fobjDS.Tables(0).Rows(0).Item("TOKSK_USER_MAIL_2").ToString.Trim
             PO_Mail3 = _fobjDS.Tables(0).Rows(0).Item("TOKSK_USER_MAIL_3").ToString.Trim
-            PO_SiyoKbn = CType(_fobjDS.Tables(0).Rows(0).Item("TOKSK_SIYO_KBN"), SharedDefinitions.genmWRRiyoKbn)
+            PO_SiyoKbn = CType(_fobjDS.Tables(0).Rows(0).Item("TOKSK_SIYO_KBN"), FKDef.genmWRRiyoKbn)
 
             GetWRUserMailInfo = 0
         Catch ex As Exception

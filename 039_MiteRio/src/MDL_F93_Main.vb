@@ -44,12 +44,12 @@ Module MDL_F93_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 '初期処理コール
-                MainDatabase.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' Exit Sub still runs Finally, which shows strErr and releases the mutex.
-                If MainDatabase.FK01_Initialize(True, strErr) <> 0 Then Exit Sub
+                If FK01.FK01_Initialize(True, strErr) <> 0 Then Exit Sub
 
                 '起動ログ作成
-                MainDatabase.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim wfrmMain As PublicationSettingsForm = New PublicationSettingsForm
                 ' A form that set DialogResult to Abort while being built is disposed without
@@ -61,7 +61,7 @@ Module MDL_F93_Main
                 End If
 
                 '終了
-                MainDatabase.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
             Exit Sub
         Catch ex As Exception

@@ -1,5 +1,5 @@
 Partial Public Class PublicationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コントロール"
 
@@ -421,7 +421,7 @@ Partial Public Class PublicationSettingsForm
 
                 .Cells(spdMain.ActiveSheet.ActiveRowIndex, m_chgCol).Value = "1"
 
-                .RowHeader.Rows(m_curRow).BackColor = MainDatabase.gcolorChangeRow
+                .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
 
             Else
                 SetLineBackColor(e.Row)
@@ -691,7 +691,7 @@ Partial Public Class PublicationSettingsForm
                         ' rewritten in the standard date format.
                         If Replace(Trim(.Cells(m_curRow, m_curCol).Text), "/", "") <> Trim(m_curEditor.Text) Then
                             bln = True
-                            .Cells(m_curRow, m_curCol).Text = DateFormatting.Com06_DayFmt(Trim(m_curEditor.Text))
+                            .Cells(m_curRow, m_curCol).Text = Com06.Com06_DayFmt(Trim(m_curEditor.Text))
                         End If
                     Case TypeOf (m_curEditor) Is GrapeCity.Win.Editors.GcNumber
                         ' Thousands separators are removed before comparing, so a change in
@@ -711,7 +711,7 @@ Partial Public Class PublicationSettingsForm
                 If bln = True Then
                     .Cells(m_curRow, m_chgCol).Value = "1"
 
-                    .RowHeader.Rows(m_curRow).BackColor = MainDatabase.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
 
                     SubChangeMode(MyMode.ItiranChanged)
                 End If

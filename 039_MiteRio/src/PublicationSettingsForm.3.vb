@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 Imports VB = Microsoft.VisualBasic
 Partial Public Class PublicationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 指定行の背景色を設定

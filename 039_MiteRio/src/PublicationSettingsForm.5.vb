@@ -1,7 +1,7 @@
 Option Strict On
 Imports GrapeCity.Win.Editors
 Partial Public Class PublicationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '''************************************************************************************
     ''' <summary>
@@ -24,7 +24,7 @@ Partial Public Class PublicationSettingsForm
         ' first.
         Dim ERR_FL As Integer = -255
         Dim sSQL As String
-        Dim SqlErr As CommonDefinitions.Com01Err
+        Dim SqlErr As Com01Def.Com01Err
         Dim OraDB As DataTable = Nothing
 
 
@@ -38,24 +38,24 @@ Partial Public Class PublicationSettingsForm
             With m_Joken
 
                 If radKokaiKbn_All.Checked = True Then
-                    .KokaiKbn = SharedDefinitions.DisclosureKbn.All
+                    .KokaiKbn = FKDef.DisclosureKbn.All
                 ElseIf KokaiKbnPublicRadio.Checked = True Then
-                    .KokaiKbn = SharedDefinitions.DisclosureKbn.Kokai
+                    .KokaiKbn = FKDef.DisclosureKbn.Kokai
                 ElseIf KokaiKbnPrivateRadio.Checked = True Then
-                    .KokaiKbn = SharedDefinitions.DisclosureKbn.Hikokai
+                    .KokaiKbn = FKDef.DisclosureKbn.Hikokai
                 End If
 
                 '状態 全て
                 If radStatus_All.Checked = True Then
-                    .Status = SharedDefinitions.genmWRStatus.All
+                    .Status = FKDef.genmWRStatus.All
 
                     '状態 有効
                 ElseIf radStatus_Yuko.Checked = True Then
-                    .Status = SharedDefinitions.genmWRStatus.Yuko
+                    .Status = FKDef.genmWRStatus.Yuko
 
                     '状態 無効
                 ElseIf radStatus_Muko.Checked = True Then
-                    .Status = SharedDefinitions.genmWRStatus.Muko
+                    .Status = FKDef.genmWRStatus.Muko
                 End If
 
                 '取引区分 全て
@@ -150,7 +150,7 @@ Partial Public Class PublicationSettingsForm
                 '*** データベース接続エラーメッセージ出力
                 PO_ErrMsg = "App_WR11_CHOBOの読み込みに失敗しました。"
                 Exit Try
-            ElseIf SqlErr = CommonDefinitions.Com01Err.Inv Then
+            ElseIf SqlErr = Com01Def.Com01Err.Inv Then
                 ''..検索条件に該当する該当データが無い
                 ERR_FL = 15
                 ' Having no matching rows in any one of the three reads returns 15 with an empty
@@ -166,13 +166,13 @@ Partial Public Class PublicationSettingsForm
             '************************************
             sSQL = ""
             sSQL = MakeSqlRead()
-            SqlErr = MainDatabase.gcnnMain.ExecuteAdapter(sSQL, ORaDs, "FK_Tanto")
+            SqlErr = FK01.gcnnMain.ExecuteAdapter(sSQL, ORaDs, "FK_Tanto")
 
             If (SqlErr) < 0 Then
                 '*** データベース接続エラーメッセージ出力
                 PO_ErrMsg = "担当者マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf SqlErr = CommonDefinitions.Com01Err.Inv Then
+            ElseIf SqlErr = Com01Def.Com01Err.Inv Then
                 ''..検索条件に該当する該当データが無い
                 ERR_FL = 15
                 ORaDs.Dispose()
@@ -186,13 +186,13 @@ Partial Public Class PublicationSettingsForm
             '************************************
             sSQL = ""
             sSQL = MakeSqlRead_Toksk()
-            SqlErr = MainDatabase.gcnnMain.ExecuteAdapter(sSQL, ORaDs, "FK_Toksk")
+            SqlErr = FK01.gcnnMain.ExecuteAdapter(sSQL, ORaDs, "FK_Toksk")
 
             If (SqlErr) < 0 Then
                 '*** データベース接続エラーメッセージ出力
                 PO_ErrMsg = "得意先マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf SqlErr = CommonDefinitions.Com01Err.Inv Then
+            ElseIf SqlErr = Com01Def.Com01Err.Inv Then
                 ''..検索条件に該当する該当データが無い
                 ERR_FL = 15
                 ORaDs.Dispose()

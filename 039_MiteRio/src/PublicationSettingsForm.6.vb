@@ -10,7 +10,7 @@ Imports System.IO
 
 
 Partial Public Class PublicationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " m_WRMailAriFl フィールド"
 
@@ -44,11 +44,11 @@ Partial Public Class PublicationSettingsForm
         Dim WW_ErrFileText As String = ""
         Dim WW_ErrInfoAll As String = ""
 
-        Dim WW_KokaiKbn As SharedDefinitions.DisclosureKbn              '公開区分
+        Dim WW_KokaiKbn As FKDef.DisclosureKbn              '公開区分
 
         Try
 
-            If MainDatabase.gunyWR_KEIYAKU_ID = "" Then
+            If FK01.gunyWR_KEIYAKU_ID = "" Then
                 PO_ErrMsg = "契約者ＩＤを指定してください"
                 Exit Try
             End If
@@ -92,7 +92,7 @@ Partial Public Class PublicationSettingsForm
                         PO_ErrMsg = "得意先アカウント名「" & WW_Row.USER_NAME & "」のWebReportのアカウント設定で「メールアドレス（メイン）」が設定されていないため、登録完了メールが送付できません。電子帳簿一覧の更新は全件中止しました。"
                         Exit Try
                     End If
-                    If WW_Row.TOKSK_SIYO_KBN = SharedDefinitions.genmWRRiyoKbn.Teisi And WW_Row.TOKSK_MAIL_FL = True Then
+                    If WW_Row.TOKSK_SIYO_KBN = FKDef.genmWRRiyoKbn.Teisi And WW_Row.TOKSK_MAIL_FL = True Then
                         PO_ErrMsg = "得意先アカウント名「" & WW_Row.USER_NAME & "」のWebReportのアカウント設定で使用区分が「停止中」に設定されている、登録完了メールが送付できません。電子帳簿一覧の更新は全件中止しました。"
                         Exit Try
                     End If
@@ -117,9 +117,9 @@ Partial Public Class PublicationSettingsForm
                 If WW_Row.KousinSiji <> MstDef.defKousin.Del Then
                     '　廃止以外
 
-                    If WW_Row.KOKAI_KBN = SharedDefinitions.DisclosureKbn.Kokai Then
+                    If WW_Row.KOKAI_KBN = FKDef.DisclosureKbn.Kokai Then
                         '　廃止以外の公開であれば、帳簿一覧テーブルのステータスを更新する
-                        If UpdateWRChobo_Kokai(WW_Row.CHOBO_ID, MainDatabase.gstrInpMan, PO_ErrMsg) <> 0 Then
+                        If UpdateWRChobo_Kokai(WW_Row.CHOBO_ID, FK01.gstrInpMan, PO_ErrMsg) <> 0 Then
                             Exit Try
                         End If
                         ' Used as a flag, not a count. It is 1 once any row has been changed, and
@@ -134,9 +134,9 @@ Partial Public Class PublicationSettingsForm
                     End If
                     ' A published entry keeps its record and is set to invalid. An unpublished one
                     ' loses both its record and its stored file.
-                    If WW_KokaiKbn = SharedDefinitions.DisclosureKbn.Kokai Then
+                    If WW_KokaiKbn = FKDef.DisclosureKbn.Kokai Then
                         '　公開済であれば、帳簿一覧のステータスを「削除(無効）」で更新
-                        If UpdateWRChobo_StatusMukou(WW_Row.CHOBO_ID, MainDatabase.gstrInpMan, PO_ErrMsg) <> 0 Then
+                        If UpdateWRChobo_StatusMukou(WW_Row.CHOBO_ID, FK01.gstrInpMan, PO_ErrMsg) <> 0 Then
                             Exit Try
                         End If
                         WW_WRChoboCnt = 1
@@ -326,7 +326,7 @@ Next_j:
                         MessageBox.Show("公開設定は完了しましたが、公開通知メール送信でエラーが発生しました。詳細は公開通知メールエラー情報ファイルをご確認ください", "WebReport公開設定", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         ' The timestamp is to the second, so each run gets its own file. A second
                         ' run within the same second overwrites the first.
-                        WW_ErrInfo = MainDatabase.gstrLogDirNm & "\公開通知メールエラー情報" & "_" & Now.ToString("yyyyMMddHHmmss") & ".txt"
+                        WW_ErrInfo = FK01.gstrLogDirNm & "\公開通知メールエラー情報" & "_" & Now.ToString("yyyyMMddHHmmss") & ".txt"
                         WW_ErrFileText = "公開通知メール送信時に以下のエラーが発生しました。原因を解消されましたら公開済帳簿で検索し「メール再送」ボタンでメールを再送してください。" & vbCrLf
                         WW_ErrFileText = WW_ErrFileText & "メールアドレスを訂正する場合は、WebReprotの「アカウント一覧」より該当得意先様の編集画面で直接、メールアドレスを訂正してから再送してください。" & vbCrLf & vbCrLf
                         WW_ErrFileText = WW_ErrFileText & WW_ErrInfoAll & vbCrLf

@@ -14,7 +14,7 @@ Imports MiteRio.DisclosureQueries
 Imports MimeKit
 
 Partial Public Class PublicationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
 

@@ -1,5 +1,5 @@
 Partial Class PublicationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Public Structure hjoCheck
         Public hjoCd As String

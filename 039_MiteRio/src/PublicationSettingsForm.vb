@@ -7,7 +7,7 @@ Imports VBReport.Document.Interop
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class PublicationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "Style名 定数"
     Private Const C_STYLENAME_CHK As String = "styChk"
@@ -79,8 +79,8 @@ Partial Public Class PublicationSettingsForm
             lblSetumei.Text = ""
             m_curEditor = Nothing
             Me.pnl1.Visible = False
-            m_kengenHyj = MainDatabase.FK01_Kengen_CanSyokai(-1)
-            m_kengenUpd = MainDatabase.FK01_Kengen_CanExecute(-1)
+            m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
+            m_kengenUpd = FK01.FK01_Kengen_CanExecute(-1)
             ''検索条件セット
             DisclosureQueries.m_Joken.Initialize()
             '-----------------------------------------------------------------------
@@ -211,7 +211,7 @@ Partial Public Class PublicationSettingsForm
 
         Dim strMsg As String = ""
         Try
-            MainDatabase.FK01_SetTitleMenu(titleMenu)       'FKの標準メニューを設定
+            FK01.FK01_SetTitleMenu(titleMenu)       'FKの標準メニューを設定
             '-------------------------------------
             '「その他」メニュー追加
             Dim omtsmMenu As New ToolStripMenuItem
@@ -257,7 +257,7 @@ Partial Public Class PublicationSettingsForm
             ' without a Tag they do nothing.
             If obj.Tag IsNot Nothing Then
                 Me.Cursor = Cursors.WaitCursor
-                MainDatabase.FK01_OpenPg(CStr(obj.Tag))
+                FK01.FK01_OpenPg(CStr(obj.Tag))
                 ' Blocks the UI thread for one second so the wait cursor stays visible while the
                 ' other program starts.
                 Threading.Thread.Sleep(1000)
@@ -284,7 +284,7 @@ Partial Public Class PublicationSettingsForm
         Dim wkStr As String = ""
         Try
             ' A negative result skips restoring the window and showing the list.
-            If MainDatabase.FK01_UpdateActivePG(MainDatabase.gstrPgID, Me.Handle, strMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsg) < 0 Then Exit Sub
 
             CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"lblFileNm"}, True)
 
@@ -292,22 +292,22 @@ Partial Public Class PublicationSettingsForm
             ' Maximized and "1" for Minimized. So a maximized save reopens maximized, a minimized
             ' save restores nothing and keeps the designed size, and only a normal save restores
             ' size and position.
-            If Com05.Com05_IniGet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
                 If wkStr = Windows.Forms.FormWindowState.Maximized Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf wkStr <> Windows.Forms.FormWindowState.Minimized Then
-                    If Com05.Com05_IniGet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
                         ' CInt throws on a value that is not a number. The catch shows the
                         ' message, and the size and position entries after it are not applied.
                         Me.Width = CInt(wkStr)
                     End If
-                    If Com05.Com05_IniGet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
                         Me.Height = CInt(wkStr)
                     End If
-                    If Com05.Com05_IniGet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
                         Me.Top = CInt(wkStr)
                     End If
-                    If Com05.Com05_IniGet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
                         Me.Left = CInt(wkStr)
                     End If
                 End If
@@ -349,14 +349,14 @@ Partial Public Class PublicationSettingsForm
 
         ' The log, the window state and the defaults are written on every close that is not
         ' cancelled.
-        MainDatabase.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
         '表示位置の保存
-        Call Com05.Com05_IniSet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CStr(m_curTaisyo))
-        Call Com05.Com05_IniSet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        Call Com05.Com05_IniSet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call Com05.Com05_IniSet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call Com05.Com05_IniSet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call Com05.Com05_IniSet(MainDatabase.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CStr(m_curTaisyo))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
         'デフォルト設定を保存
         Call WriteIni()
     End Sub

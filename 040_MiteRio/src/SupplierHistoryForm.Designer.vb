@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class SupplierHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -451,7 +451,7 @@ Partial Class SupplierHistoryForm
         Me.txtCd.orgNeedKeyDownSansyo = True
         Me.txtCd.orgNeedValidCheck = False
         Me.txtCd.orgNeedZaikoYou = False
-        Me.txtCd.orgSiyoFlg = UsageFlagDefs.FK02Siyokbn.SiyoAll
+        Me.txtCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.GcShortcut1.SetShortcuts(Me.txtCd, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.F2}, New Object() {Me.txtCd}, New String() {"ShortcutClear"}))
         Me.txtCd.Size = New System.Drawing.Size(120, 19)

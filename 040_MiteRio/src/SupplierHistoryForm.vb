@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Public Class SupplierHistoryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     ''*****************************************************************************
@@ -134,7 +134,7 @@ Public Class SupplierHistoryForm
 
             ' A negative result stops loading before the layout restore and the mode change. Any
             ' text it puts into msg is shown by the Finally block.
-            If AppSession.FK01_UpdateActivePG(AppSession.gstrPgID, Me.Handle, msg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, msg) < 0 Then Exit Sub
 
             'SetShortCutKeys
             Call SetShortcuts(Me, GcShortcut1, New String() {"txtCd"}, True)
@@ -143,7 +143,7 @@ Public Class SupplierHistoryForm
             '/// 前回画面サイズの復元（最小化・最小化以外に場合分け）               ///
             '-----------------------------------------------------------------------------
             '正常、かつWindowStateの保存がある時
-            If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState", strTmp) = 0 And strTmp <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strTmp) = 0 And strTmp <> "" Then
                 ' FormClosing writes the state as its enum number, and CStr of the enum gives the
                 ' same text. For example, Maximized is written and compared as "2".
                 If strTmp = CStr(System.Windows.Forms.FormWindowState.Maximized) Then
@@ -154,29 +154,29 @@ Public Class SupplierHistoryForm
                     ' Size and position are restored only for a normal window. The values are
                     ' written as whole numbers on close. Text that is not numeric makes CInt
                     ' throw, and the Catch shows the message and skips SubChangeMode(Init).
-                    If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTmp) = 0 And strTmp <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTmp) = 0 And strTmp <> "" Then
                         Me.Width = CInt(strTmp)
                     End If
-                    If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTmp) = 0 And strTmp <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTmp) = 0 And strTmp <> "" Then
                         Me.Height = CInt(strTmp)
                     End If
-                    If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTmp) = 0 And strTmp <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTmp) = 0 And strTmp <> "" Then
                         Me.Top = CInt(strTmp)
                     End If
-                    If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTmp) = 0 And strTmp <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTmp) = 0 And strTmp <> "" Then
                         Me.Left = CInt(strTmp)
                     End If
                 End If
                 '正常、かつスプレッド列幅の保存がある時
-                If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", strTmp) = 0 And strTmp <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", strTmp) = 0 And strTmp <> "" Then
                     ' Column widths are restored only when a WindowState entry was read
                     ' successfully, because they sit inside that If.
                     spd1_Sheet1.Columns(enmCol.MainVal).Width = CInt(strTmp)
                 End If
-                If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", strTmp) = 0 And strTmp <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", strTmp) = 0 And strTmp <> "" Then
                     spd1_Sheet1.Columns(enmCol.AftVal).Width = CInt(strTmp)
                 End If
-                If IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", strTmp) = 0 And strTmp <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", strTmp) = 0 And strTmp <> "" Then
                     spd1_Sheet1.Columns(enmCol.Setumei).Width = CInt(strTmp)
                 End If
             End If
@@ -214,22 +214,22 @@ Public Class SupplierHistoryForm
     ''*****************************************************************************
     Private Sub SupplierHistoryForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
-        AppSession.FK01_WriteOpeLog("終了", " ")
+        FK01.FK01_WriteOpeLog("終了", " ")
 
         '-----------------------------------------------------------------------------
         '終了処理
         '-----------------------------------------------------------------------------
         'スプレッドの列幅およびフォームの表示位置/大きさを登録
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
         ' These values are saved whatever the state, but Load uses them only when the saved state
         ' is Normal.
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(enmCol.MainVal).Width))
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(enmCol.AftVal).Width))
-        Call IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(enmCol.Setumei).Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(enmCol.MainVal).Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(enmCol.AftVal).Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(enmCol.Setumei).Width))
 
     End Sub
 
@@ -240,7 +240,7 @@ Public Class SupplierHistoryForm
     ''*****************************************************************************
     Private Sub SupplierHistoryForm_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         'エンターキーが押されたときのイベント
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
 
         If (Me.Enabled = True) Then
             Select Case e.KeyCode
@@ -310,12 +310,12 @@ Public Class SupplierHistoryForm
             spd1_Sheet1.Columns(enmCol.FieldNm).Visible = False
             spd1_Sheet1.Columns(enmCol.FieldKm).Visible = False
 
-            spd1_Sheet1.Columns(enmCol.Setumei).BackColor = ControlDefaults.lockedBackColor
+            spd1_Sheet1.Columns(enmCol.Setumei).BackColor = CtlDef.lockedBackColor
 
             '-----------------------------------------------------------------------------
             '使用しないフィールドを非表示
             '-----------------------------------------------------------------------------
-            If AppSession.gunyMIHARAI_OPTION <> FkDefinitions.genmMiharaiOption.Ari Then
+            If FK01.gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
 
                 ' The rows are hidden rather than deleted, so MoveRecord still fills them. The
                 ' listed fields must therefore still exist in the result tables.
@@ -604,7 +604,7 @@ Public Class SupplierHistoryForm
 
             ' The lookup is logged before the query, so it is recorded even when the query fails
             ' or finds nothing.
-            AppSession.FK01_WriteOpeLog("表示", "仕入先コード: " & txtCd.Text)
+            FK01.FK01_WriteOpeLog("表示", "仕入先コード: " & txtCd.Text)
 
 
             ' On a negative result, Finally shows the message that GetData put into msg.

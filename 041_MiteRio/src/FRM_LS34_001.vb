@@ -65,11 +65,11 @@ Partial Public Class FRM_LS34_001
     ''' <summary>
     ''' Each program ID is paired with its own executable; change both together.
     ''' </summary>
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIRINP_EXENAME As String = "FkHb_D31.exe"
 
     '詳細画面(社員入力)PG起動用
     Private Const C_SHAINP_PGID As String = "D81"
-    Private Const C_SHAINP_EXENAME As String = "SeldaFen_D81.exe"
+    Private Const C_SHAINP_EXENAME As String = "FkHb_D81.exe"
 
     ' Excel帳票(未払金元帳_消込なし)
     Private Const C_XLS_SHEET_NM_KESINASI As String = "未払金元帳_消込なし"
@@ -105,7 +105,7 @@ Partial Public Class FRM_LS34_001
 
 
     'DefaultのExcelテンプレートNM
-    Public Const C_XLS_CONVERT_FILENM = "\SeldaFen_HenkanMacro.xlsm"
+    Public Const C_XLS_CONVERT_FILENM = "\FkHb_HenkanMacro.xlsm"
     ''' <summary>
     ''' This must match a macro name inside the conversion workbook, or the conversion call cannot
     ''' find it.

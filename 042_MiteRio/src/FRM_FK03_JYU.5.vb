@@ -51,7 +51,7 @@ Partial Public Class FRM_FK03_JYU
                 Case Com01Def.Com01Err.Inv
                     'データなし
                     plngRet = 15
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                     'データあり
                     '正常終了
                     plngRet = 0

@@ -88,7 +88,7 @@ Module MDL_M50_001
             End If
 
             'トランザクションを開始
-            If gcnnMain.BeginTrans <> Com01Def.Com01Err.NomalEnd Then
+            If gcnnMain.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -119,7 +119,7 @@ Module MDL_M50_001
                         intRet = -115
                         Exit Try
 
-                    Case Com01Def.Com01Err.NomalEnd
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         PO_ErrMsg = "倉庫別商品在庫マスタの更新に失敗しました。"
                         PO_ErrMsg &= "(倉庫別商品在庫マスタ　倉庫コード[" & m_M53List_Update(i).SOUKO_CD & "]　商品コード[" & m_M53List_Update(i).HIN_CD & "])"
@@ -179,7 +179,7 @@ Module MDL_M50_001
                             intRet = -100
                             Exit Try
 
-                        Case Com01Def.Com01Err.NomalEnd
+                        Case Com01Def.Com01Err.Ok
                         Case Else
                             PO_ErrMsg = "倉庫別商品在庫マスタの追加に失敗しました。"
                             PO_ErrMsg &= "(倉庫別商品在庫マスタ　倉庫コード[" & m_M53List_Update(i).SOUKO_CD & "]　商品コード[" & m_M53List_Update(i).HIN_CD & "])"
@@ -282,7 +282,7 @@ Module MDL_M50_001
             PO_ds = New DataSet
             Com01Err = gcnnMain.ExecuteAdapter(sql.ToString, PO_ds, "")
             ' Negative results are failures. Inv is not negative and is handled next.
-            If Com01Err < Com01Def.Com01Err.NomalEnd Then
+            If Com01Err < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫別商品マスタの読み込みに失敗しました。"
                 Exit Try
             End If
@@ -354,7 +354,7 @@ Module MDL_M50_001
             ds = New DataSet
             '在庫管理要否が「要」の商品を読み込む
             If gcnnMain.ExecuteAdapter("SELECT HIN_CD FROM M52_HIN WHERE ZAIKO_YOUHI = " & MasterDefinitions.defZaikoYouhi.Youhi & " AND KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ",
-                                        ds, "") <> Com01Def.Com01Err.NomalEnd Then
+                                        ds, "") <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "在庫管理が必要な商品コードの取得に失敗しました"
                 Exit Try
             End If
@@ -368,7 +368,7 @@ Module MDL_M50_001
             'データセットの初期化
             ds = New DataSet
             If gcnnMain.ExecuteAdapter("SELECT SOUKO_CD FROM M50_SOUKO WHERE KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ",
-                                        ds, "") <> Com01Def.Com01Err.NomalEnd Then
+                                        ds, "") <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫コードの取得に失敗しました"
                 Exit Try
             End If

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class WarehouseMasterForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     '----------------------------------------------------------------------------------------------
     '定数宣言

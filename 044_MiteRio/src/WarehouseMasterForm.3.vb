@@ -1,5 +1,5 @@
 Partial Public Class WarehouseMasterForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Picks the inline editor for the active cell. Text columns share txtItiranStr, which copies
@@ -210,7 +210,7 @@ Partial Public Class WarehouseMasterForm
 
                 If blnUpdate Then
                     .Cells(m_curRow, m_chgCol).Value = "1"             '変更フラグを立てる
-                    .RowHeader.Rows(m_curRow).BackColor = AppGlobals.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                     ' Editing the last row appends another row, so a blank entry row stays at the
                     ' bottom. SpdAddRow adds nothing when m_kengenAdd is False.
                     If m_curRow = .RowCount() - 1 Then                  '最終行の場合は行を追加
@@ -251,7 +251,7 @@ Partial Public Class WarehouseMasterForm
 
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor        ' 行の背景色
-                    .RowHeader.Rows(m_curRow).BackColor = AppGlobals.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
 
                 Else
                     ' A negative result means failure with strMsg filled in. Exit Sub still runs

@@ -5,7 +5,7 @@ Imports System.ComponentModel
 
 
 Partial Public Class WarehouseMasterForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
 #Region "スタイル定義"
 #End Region
@@ -66,7 +66,7 @@ Partial Public Class WarehouseMasterForm
             ' The combo is selected by the code held one column to the left of the display column:
             ' office code in 14 for 15, warehouse class value in 18 for 19, use class value in 20
             ' for 21. Moving any of these columns breaks this pairing.
-            ComboBoxHelper.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, -1, 0)
+            FK04.FK04_GetComboSelectIndex(cboItiranCombo, spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, -1, 0)
 
         Catch ex As Exception
             ' Frame 0 is this method. Its type and name are appended so the message shows where
@@ -127,7 +127,7 @@ Partial Public Class WarehouseMasterForm
         Try
 
             ''ドロップダウンリストが表示されている場合は処理無し
-            If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = True Then Exit Try
+            If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then Exit Try
 
             Select Case e.KeyCode
                 'Enterキー押下
@@ -408,7 +408,7 @@ Partial Public Class WarehouseMasterForm
             End If
 
             ' Logged before the grid is cleared, with the office text as shown in the combo.
-            AppGlobals.FK01_WriteOpeLog("一覧表示", "事業所コード: " & cboItiranJigyou.Text)
+            FK01.FK01_WriteOpeLog("一覧表示", "事業所コード: " & cboItiranJigyou.Text)
 
             HideEditor(True)
 
@@ -547,7 +547,7 @@ Partial Public Class WarehouseMasterForm
                 SubChangeMode(MyMode.InitErr)
 
 
-                AppGlobals.FK01_FncToTopGamenEx(Me.Handle, RtnMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, RtnMsg)
                 Exit Try
             End If
 
@@ -871,7 +871,7 @@ Partial Public Class WarehouseMasterForm
                     ' Only a row inside the grid opens its record by the code in column 2. An
                     ' out-of-range row opens an empty panel.
                     If spdMaster.ActiveSheet.RowCount > m_curRow And m_curRow >= 0 Then
-                        AppGlobals.FK01_WriteOpeLog("個別表示", "倉庫コード: " & SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, m_curRow, 2))
+                        FK01.FK01_WriteOpeLog("個別表示", "倉庫コード: " & SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, m_curRow, 2))
                         ShowKobetuPanel(SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, m_curRow, 2))
                     Else
                         ShowKobetuPanel("")
@@ -927,7 +927,7 @@ Partial Public Class WarehouseMasterForm
             Me.Cursor = Cursors.WaitCursor
 
             ' Logged before the delete runs, so an attempt is recorded even when the delete fails.
-            AppGlobals.FK01_WriteOpeLog("削除", "倉庫コード: " & txtCd.Text)
+            FK01.FK01_WriteOpeLog("削除", "倉庫コード: " & txtCd.Text)
 
             '倉庫削除
             If m_clsSouko.FncDelete(txtCd.Text, True, RtnMsg) < 0 Then

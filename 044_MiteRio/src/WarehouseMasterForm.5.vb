@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class WarehouseMasterForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------------
     ' F10キー押下処理

@@ -3,7 +3,7 @@ Option Explicit On
 Imports MasterDefinitions.defMstListExcelFormat
 
 Partial Public Class WarehouseMasterForm
-  Inherits BaseListForm
+  Inherits FRM_COM01_001
 
     'Windows フォーム デザイナで必要です。
 
@@ -112,7 +112,7 @@ Partial Public Class WarehouseMasterForm
       ' -255 means the update did not finish, either because KousinSouko returned it or because it
       ' threw. Any other value redisplays the panel selected by m_curTaisyo.
       If CInt(e.Result) = -255 Then
-        AppGlobals.FK01_FncToTopGamenEx(Me.Handle, rtn)
+        FK01.FK01_FncToTopGamenEx(Me.Handle, rtn)
       Else
         If m_curTaisyo = enmTaisyo.Itiran Then
           ShowItiranPanel()

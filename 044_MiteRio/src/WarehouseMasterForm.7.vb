@@ -1,5 +1,5 @@
 Partial Public Class WarehouseMasterForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     Private Enum MyMode As Integer
         ''' <summary>

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class WarehouseMasterForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
 #Region "宣言"
 
@@ -11,7 +11,7 @@ Partial Public Class WarehouseMasterForm
     Private Const C_STYLENAME_INTEGER As String = "styNum"        '数値
 
     'リストフォーマットファイル名
-    Private Const C_LST_FMT_FILENM As String = "\SeldaFen_ListFmtMst.xlsm"
+    Private Const C_LST_FMT_FILENM As String = "\FkHb_ListFmtMst.xlsm"
 
     'ワークファイル名
     Private Const C_WK_TXTFILE_NM As String = "\wk_倉庫登録.txt"
@@ -81,10 +81,10 @@ Partial Public Class WarehouseMasterForm
             pnl1.Visible = False
             pnlKobetu.Visible = False
 
-            MDL_M50_Main.m_kengenHyj = AppGlobals.FK01_Kengen_CanSyokai(-1)
-            MDL_M50_Main.m_kengenAdd = AppGlobals.FK01_Kengen_CanAdd(-1)
-            MDL_M50_Main.m_kengenEdt = AppGlobals.FK01_Kengen_CanEdit(-1)
-            MDL_M50_Main.m_kengenDel = AppGlobals.FK01_Kengen_CanDelete(-1)
+            MDL_M50_Main.m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
+            MDL_M50_Main.m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1)
+            MDL_M50_Main.m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1)
+            MDL_M50_Main.m_kengenDel = FK01.FK01_Kengen_CanDelete(-1)
 
             ' For docked panels, WinForms lays out from the back of the z-order, so pnlTitle, sent
             ' back last, takes its edge first. pnlItiran stays in front and fills whatever space
@@ -103,7 +103,7 @@ Partial Public Class WarehouseMasterForm
                 Exit Sub
             End If
 
-            MDL_M50_Main.m_clsSouko = New CLS_M50_Souko(AppGlobals.gcnnMain)
+            MDL_M50_Main.m_clsSouko = New CLS_M50_Souko(FK01.gcnnMain)
             m_soukoData = New List(Of CLS_M50_Souko.gtypSouko)
 
             MakeSentakuList()
@@ -124,7 +124,7 @@ Partial Public Class WarehouseMasterForm
             txtFaxno.MaxLength = 15
             txtMail.MaxLength = 50
 
-            ComboBoxHelper.FK04_SetCombo_Jigyou(True, strErrMsg, cboItiranJigyou, BusinessCombo)
+            FK04.FK04_SetCombo_Jigyou(True, strErrMsg, cboItiranJigyou, BusinessCombo)
             SetComboItem(MDL_M50_Main.m_listSoukoKbn, cboSoukoKbn)
 
             ' The list's code search box takes its length, IME and format from txtCd when the form
@@ -137,8 +137,8 @@ Partial Public Class WarehouseMasterForm
 
             ' Only under this setting is the list combo moved to the login business unit.
             ' Otherwise it keeps whatever FK04_SetCombo_Jigyou selected.
-            If AppGlobals.gunyKNSK_INIT_JIGYOU = FkDefinitions.genmKnskInitJigyou.LoginJigyou Then
-                ComboBoxHelper.FK04_GetComboSelectIndex(CObj(cboItiranJigyou), AppGlobals.gstrInpJigyou, True, 0, 0)
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                FK04.FK04_GetComboSelectIndex(CObj(cboItiranJigyou), FK01.gstrInpJigyou, True, 0, 0)
             End If
 
         Catch ex As Exception
@@ -165,31 +165,31 @@ Partial Public Class WarehouseMasterForm
         Dim strVal As String = ""
         Try
             ' A negative result stops Load before either view is shown.
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
-            ControlDefinitions.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranCd", "txtItiranKm", "txtItiranMstCd", "txtItiranStr", "cboItiranCombo", "txtCd"}, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtItiranCd", "txtItiranKm", "txtItiranMstCd", "txtItiranStr", "cboItiranCombo", "txtCd"}, True)
 
             ' The value is the enum's number as written by CStr at closing, so the comparisons
             ' below must also use CStr. A saved Minimized state restores neither size nor
             ' position.
-            If CommonUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 And strVal <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strVal) = 0 And strVal <> "" Then
                 If strVal = CStr(FormWindowState.Maximized) Then
                     WindowState = FormWindowState.Maximized
                 ElseIf strVal <> CStr(FormWindowState.Minimized) Then
-                    If CommonUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strVal) = 0 And strVal <> "" Then
                         ' CInt throws on a non-numeric entry; the catch below reports it and no
                         ' view is opened.
                         Me.Width = CInt(strVal)
                     End If
-                    If CommonUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strVal) = 0 And strVal <> "" Then
                         Me.Height = CInt(strVal)
                     End If
-                    If CommonUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strVal) = 0 And strVal <> "" Then
                         Me.Top = CInt(strVal)
                     End If
-                    If CommonUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 And strVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strVal) = 0 And strVal <> "" Then
                         Me.Left = CInt(strVal)
                     End If
                 End If
@@ -197,7 +197,7 @@ Partial Public Class WarehouseMasterForm
 
             ' Only a stored "0" opens the list view. A missing, empty or other value opens the
             ' single-record view.
-            If CommonUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", strVal) = 0 And strVal <> "" AndAlso strVal = CStr(0) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", strVal) = 0 And strVal <> "" AndAlso strVal = CStr(0) Then
                 If ShowItiranPanel() < 0 Then
                     Exit Sub
                 End If
@@ -237,23 +237,23 @@ Partial Public Class WarehouseMasterForm
         End If
 
         ' The log entry and the saves below run only once closing is settled.
-        AppGlobals.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         ' Saving the current view makes the next Load reopen the same one.
-        CommonUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CStr(m_curTaisyo))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CStr(m_curTaisyo))
         ' Size and position are written in every window state, but Load applies them only when the
         ' saved state is neither Maximized nor Minimized.
-        CommonUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
-        CommonUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        CommonUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        CommonUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        CommonUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
     End Sub
 
     Private Sub FRM_M50_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' F1 is ignored while a drop-down is open, so the key stays with that control, and also
         ' while the form is disabled.
-        If Not ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
             Select Case e.KeyCode
                 Case Keys.F1
                     ' Display runs from F1 only when m_curTaisyo is 0; in any other view the key

@@ -52,25 +52,25 @@ Public Class DatabaseBackupForm
             Dim strBuf As String = ""
 
             '前回バックアップフォルダー
-            Call AppCore.FK01_GetUnyoInfoOne(AppCore.gstrPgID, "", "BackupDir", strBuf, strErrMsg, "", "", "")
+            Call FK01.FK01_GetUnyoInfoOne(FK01.gstrPgID, "", "BackupDir", strBuf, strErrMsg, "", "", "")
             If strBuf <> "" Then
                 txtDir.Text = strBuf
             End If
 
             '前回指定したファイル名
-            Call AppCore.FK01_GetUnyoInfoOne(AppCore.gstrPgID, "", "SiteiFileNm", strBuf, strErrMsg, "", "", "")
+            Call FK01.FK01_GetUnyoInfoOne(FK01.gstrPgID, "", "SiteiFileNm", strBuf, strErrMsg, "", "", "")
             If strBuf <> "" Then
                 txtFileNm.Text = strBuf
             End If
 
             '前回コピーフォルダー
-            Call AppCore.FK01_GetUnyoInfoOne(AppCore.gstrPgID, "", "CopyDir", strBuf, strErrMsg, "", "", "")
+            Call FK01.FK01_GetUnyoInfoOne(FK01.gstrPgID, "", "CopyDir", strBuf, strErrMsg, "", "", "")
             If strBuf <> "" Then
                 txtCopyDir.Text = strBuf
             End If
 
             '履歴数
-            Call AppCore.FK01_GetUnyoInfoOne(AppCore.gstrPgID, "", "BackupRirekiSu", strBuf, strErrMsg, "", "", "")
+            Call FK01.FK01_GetUnyoInfoOne(FK01.gstrPgID, "", "BackupRirekiSu", strBuf, strErrMsg, "", "", "")
             ' A missing or non-numeric value falls back to MC_RIREKI_SU. A numeric value outside
             ' the Integer range makes CInt throw, which ends in the Catch and sets DialogResult to
             ' Abort.
@@ -82,7 +82,7 @@ Public Class DatabaseBackupForm
 
             ' Default name for rotated backups. For example, a database named Sales gives
             ' Sales.bak.
-            m_dafaultFileNm = AppCore.gcnnMain.DatabaseNm & ".bak"
+            m_dafaultFileNm = FK01.gcnnMain.DatabaseNm & ".bak"
 
         Catch ex As Exception
 
@@ -124,10 +124,10 @@ Public Class DatabaseBackupForm
 
             ' A result below zero skips SubChangeMode. Any message left in strErrMsg is still
             ' shown by the Finally.
-            If AppCore.FK01_UpdateActivePG(AppCore.gstrPgID, Me.Handle, strErrMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then Exit Sub
 
             '前回の画面状態を復元
-            If CommonFileUtil.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) = 0 And strBuf <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) = 0 And strBuf <> "" Then
                 ' Both sides use CStr of the enum, matching what FormClosing writes. A stored
                 ' Minimized state restores nothing, so the window opens at its designer size and
                 ' position. Width, height and position are restored only for the Normal state.
@@ -138,16 +138,16 @@ Public Class DatabaseBackupForm
                 Else
                     ' A non-numeric ini value makes CInt throw, which puts the form in InitErr
                     ' with pnl1 hidden.
-                    If CommonFileUtil.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0 And strBuf <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0 And strBuf <> "" Then
                         Me.Width = CInt(strBuf)
                     End If
-                    If CommonFileUtil.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) = 0 And strBuf <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) = 0 And strBuf <> "" Then
                         Me.Height = CInt(strBuf)
                     End If
-                    If CommonFileUtil.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0 And strBuf <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0 And strBuf <> "" Then
                         Me.Top = CInt(strBuf)
                     End If
-                    If CommonFileUtil.Com05_IniGet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0 And strBuf <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0 And strBuf <> "" Then
                         Me.Left = CInt(strBuf)
                     End If
                 End If
@@ -185,24 +185,24 @@ Public Class DatabaseBackupForm
         Dim strErrMsg As String = ""
 
         '操作ログ書込
-        Call AppCore.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         '前回実行のバックアップフォルダー
-        Call AppCore.FK01_WriteUnyoInfo(AppCore.gstrPgID, "", "BackupDir", Trim(txtDir.Text), strErrMsg, True, True, "", "", "", "")
+        Call FK01.FK01_WriteUnyoInfo(FK01.gstrPgID, "", "BackupDir", Trim(txtDir.Text), strErrMsg, True, True, "", "", "", "")
         '前回規定外のファイル名で出力した場合のファイル名
-        Call AppCore.FK01_WriteUnyoInfo(AppCore.gstrPgID, "", "SiteiFileNm", Trim(txtFileNm.Text), strErrMsg, True, True, "", "", "", "")
+        Call FK01.FK01_WriteUnyoInfo(FK01.gstrPgID, "", "SiteiFileNm", Trim(txtFileNm.Text), strErrMsg, True, True, "", "", "", "")
         '前回実行のコピーフォルダー
-        Call AppCore.FK01_WriteUnyoInfo(AppCore.gstrPgID, "", "CopyDir", Trim(txtCopyDir.Text), strErrMsg, True, True, "", "", "", "")
+        Call FK01.FK01_WriteUnyoInfo(FK01.gstrPgID, "", "CopyDir", Trim(txtCopyDir.Text), strErrMsg, True, True, "", "", "", "")
 
 
         '画面情報をiniファイルへ書き込み
-        Call CommonFileUtil.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
         ' When the form closes maximized, these are the maximized bounds. Load ignores them in
         ' that case.
-        Call CommonFileUtil.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call CommonFileUtil.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call CommonFileUtil.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call CommonFileUtil.Com05_IniSet(AppCore.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
     End Sub
 
@@ -462,9 +462,9 @@ Public Class DatabaseBackupForm
 
             ' The folder must already exist. On failure, the message comes from
             ' CommonFileUtil.m_errCom05 and is shown by the Finally.
-            If CommonFileUtil.Com05_CheckFolderExist(txtDir.Text, False) <> 0 Then
+            If Com05.Com05_CheckFolderExist(txtDir.Text, False) <> 0 Then
                 Me.ActiveControl = txtDir
-                strErrMsg = CommonFileUtil.m_errCom05
+                strErrMsg = Com05.m_errCom05
                 Exit Sub
             End If
 
@@ -483,7 +483,7 @@ Public Class DatabaseBackupForm
                 End If
             End If
 
-            Call AppCore.FK01_WriteOpeLog("実行", "バックアップ")
+            Call FK01.FK01_WriteOpeLog("実行", "バックアップ")
 
             blnNext = True
             Call bgWorkerBackup.RunWorkerAsync()
@@ -551,7 +551,7 @@ Public Class DatabaseBackupForm
                 ' 3, so _3 goes to _4 and _2 to _3, and _5 is left alone. If _2 is missing, index
                 ' is 1 and nothing is shifted.
                 For i As Integer = 2 To m_rirekiSu - 1
-                    CommonFileUtil.Com05_PathBuild(txtDir.Text, AppCore.gcnnMain.DatabaseNm & "_" & CStr(i) & ".bak", strPath)
+                    Com05.Com05_PathBuild(txtDir.Text, FK01.gcnnMain.DatabaseNm & "_" & CStr(i) & ".bak", strPath)
                     If System.IO.File.Exists(strPath) = False Then
                         'ファイルがない場合　履歴の一番後ろ　空き領域の最後と思われる
                         index = i - 1
@@ -563,8 +563,8 @@ Public Class DatabaseBackupForm
                 ' slot's own file is overwritten. Going upward would copy the same file into every
                 ' slot. With all five slots present, _4 overwrites _5, so the oldest copy is lost.
                 For i As Integer = index To 2 Step -1
-                    CommonFileUtil.Com05_PathBuild(txtDir.Text, AppCore.gcnnMain.DatabaseNm & "_" & CStr(i) & ".bak", strPath)
-                    CommonFileUtil.Com05_PathBuild(txtDir.Text, AppCore.gcnnMain.DatabaseNm & "_" & CStr(i + 1) & ".bak", strPathNext)
+                    Com05.Com05_PathBuild(txtDir.Text, FK01.gcnnMain.DatabaseNm & "_" & CStr(i) & ".bak", strPath)
+                    Com05.Com05_PathBuild(txtDir.Text, FK01.gcnnMain.DatabaseNm & "_" & CStr(i + 1) & ".bak", strPathNext)
                     If System.IO.File.Exists(strPath) Then
                         System.IO.File.Copy(strPath, strPathNext, True)
                         strPath = strPathNext
@@ -574,8 +574,8 @@ Public Class DatabaseBackupForm
                 ' The previous default backup becomes _2 only after the older files have moved up.
                 ' With m_rirekiSu of 2 or less both loops are skipped, but this copy still runs,
                 ' so _2 is written whenever <DatabaseNm>.bak exists.
-                CommonFileUtil.Com05_PathBuild(txtDir.Text, AppCore.gcnnMain.DatabaseNm & ".bak", strPath)
-                CommonFileUtil.Com05_PathBuild(txtDir.Text, AppCore.gcnnMain.DatabaseNm & "_2.bak", strPathNext)
+                Com05.Com05_PathBuild(txtDir.Text, FK01.gcnnMain.DatabaseNm & ".bak", strPath)
+                Com05.Com05_PathBuild(txtDir.Text, FK01.gcnnMain.DatabaseNm & "_2.bak", strPathNext)
                 If System.IO.File.Exists(strPath) Then
                     System.IO.File.Copy(strPath, strPathNext, True)
                     strPath = strPathNext
@@ -586,11 +586,11 @@ Public Class DatabaseBackupForm
 
             ' m_backupFileNm and m_backupPath are kept for bgWorkerCopy_DoWork, which copies
             ' exactly this file.
-            CommonFileUtil.Com05_PathBuild(txtDir.Text, m_backupFileNm, m_backupPath)
+            Com05.Com05_PathBuild(txtDir.Text, m_backupFileNm, m_backupPath)
 
             ''バックアップ作成
-            If AppCore.gcnnMain.BackupToDisc(m_backupPath, True) <> DatabaseOperationResults.Success Then
-                strErrMsg = AppCore.gcnnMain.ErrorMessage
+            If FK01.gcnnMain.BackupToDisc(m_backupPath, True) <> DatabaseOperationResults.Success Then
+                strErrMsg = FK01.gcnnMain.ErrorMessage
                 Exit Sub
             End If
 
@@ -685,13 +685,13 @@ Public Class DatabaseBackupForm
                 Exit Sub
             End If
 
-            If CommonFileUtil.Com05_CheckFolderExist(txtCopyDir.Text, False) <> 0 Then
+            If Com05.Com05_CheckFolderExist(txtCopyDir.Text, False) <> 0 Then
                 Me.ActiveControl = txtCopyDir
-                strErrMsg = CommonFileUtil.m_errCom05
+                strErrMsg = Com05.m_errCom05
                 Exit Sub
             End If
 
-            Call AppCore.FK01_WriteOpeLog("実行", "コピー")
+            Call FK01.FK01_WriteOpeLog("実行", "コピー")
 
             blnNext = True
             Call bgWorkerCopy.RunWorkerAsync()
@@ -733,7 +733,7 @@ Public Class DatabaseBackupForm
 
             ' The copy keeps the backup's file name. The check is an exact string comparison of
             ' the two built paths.
-            Call CommonFileUtil.Com05_PathBuild(txtCopyDir.Text, m_backupFileNm, strPath)
+            Call Com05.Com05_PathBuild(txtCopyDir.Text, m_backupFileNm, strPath)
             If m_backupPath = strPath Then
                 strErrMsg = "同じ場所にコピーはできません"
                 Exit Sub
@@ -771,7 +771,7 @@ Public Class DatabaseBackupForm
 
             If CType(e.Result, Integer) = -255 Then
                 '中断処理
-                Call AppCore.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                Call FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
                 Me.ActiveControl = txtCopyDir
 
             Else

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports System.ComponentModel
 
 Partial Public Class PaymentHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 1セル目（見た目上）の日付列の背景色
@@ -78,7 +78,7 @@ Partial Public Class PaymentHistoryForm
             End If
             '------------エラー処理------------
 
-            If FK01.gunyMIHARAI_OPTION <> FlagDefinitions.genmMiharaiOption.Ari Then
+            If FK01.gunyMIHARAI_OPTION <> FKDef.genmMiharaiOption.Ari Then
                 ' This must run after SetSpdInfo, which fills m_SpdInfo. The column for field 8 is
                 ' hidden unless the option is Ari.
                 spd1_Main.Columns(m_SpdInfo.Fld(8).Retu).Visible = False
@@ -354,7 +354,7 @@ Partial Public Class PaymentHistoryForm
     End Sub
 
     Private Sub NrmCtl_KeyDown(sender As Object, e As KeyEventArgs)
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
             'ドロップダウン中は何もしない
             Exit Sub
         End If

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports SpdComm2
 Imports FlagDefinitions
 Partial Public Class PaymentHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "メンバー定数"
 
@@ -207,7 +207,7 @@ Exit_Function:
             CtlsImeIngoreInp.Clear()
 
             'ショートカット設定
-            ControlDefinitions.SetShortcuts(Me, GcShortcut1, CtlsImeIngoreInp.ToArray(), False)
+            CtlDef.SetShortcuts(Me, GcShortcut1, CtlsImeIngoreInp.ToArray(), False)
 
             SetShortcutsAll = C_OK
 

@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread
 
 
 Partial Public Class PaymentHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     Private Sub SubModeRirekiDsp()
         '///////////////////////////////////////////////////////////////////////////////////
@@ -45,7 +45,7 @@ Partial Public Class PaymentHistoryForm
             lblTegataSite.Text = m_Sirsk.TEGATA_SITE & "日"     '手形サイト
             lbl = lblTesuuryoFl
             ' Any flag other than Senpou, including an unset one, shows 当方負担.
-            If m_Sirsk.TESUURYO_FL = FlagDefinitions.genmTesuuryoFl.Senpou Then
+            If m_Sirsk.TESUURYO_FL = FKDef.genmTesuuryoFl.Senpou Then
                 lbl.Text = "先方負担"
             Else : lbl.Text = "当方負担"
             End If
@@ -118,7 +118,7 @@ Partial Public Class PaymentHistoryForm
                 '伝票No
                 txtDenNo.Text = .DEN_NO
                 'チェックマークつき警告表示
-                lblNotice.Visible = (.LOG_FL = FlagDefinitions.genmLogKbn.Delete)
+                lblNotice.Visible = (.LOG_FL = FKDef.genmLogKbn.Delete)
 
                 '支払先コード＆名称
                 lblSirskCd.Text = .SIRSK_CD
@@ -135,7 +135,7 @@ Partial Public Class PaymentHistoryForm
             ' m_Rireki(0) is the live voucher or, when that is gone, the first log row found by
             ' the quick-view search.
             With m_Rireki(0)
-                If m_Sirsk.SIME_TYPE = FlagDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     '締日が集中のとき、伝票日付と締日付を「yyyy/MM/dd(ddd)形式」で表示する - 2018.10.04
                     Dim ymd As Date = Com06.Com06_ToDate(.DEN_YMD, Com06.DATESTR_TYPE.YMD)
                     ' The format "yyyy/MM/dd" with InvariantInfo keeps '/' literal whatever date
@@ -148,7 +148,7 @@ Partial Public Class PaymentHistoryForm
                     VoucherDateLabel.Text = Com06.ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 End If
 
-                If m_Sirsk.SIME_TYPE = FlagDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     '締日が集中のとき、伝票日付と締日付を「yyyy/MM/dd(ddd)形式」で表示する - 2018.10.04
                     Dim ymd As Date = Com06.Com06_ToDate(Com06.Com06_99toDD(.SIME_YMD), Com06.DATESTR_TYPE.YMD)
                     lblSimeYmd.Text = ymd.ToString("yyyy/MM/dd", DateTimeFormatInfo.InvariantInfo) + ymd.ToString("(ddd)")
@@ -166,7 +166,7 @@ Partial Public Class PaymentHistoryForm
                 lblTegataSite.Text = m_Sirsk.TEGATA_SITE & "日"
                 '手数料負担
                 Dim lbl As Label = lblTesuuryoFl
-                If m_Sirsk.TESUURYO_FL = FlagDefinitions.genmTesuuryoFl.Senpou Then
+                If m_Sirsk.TESUURYO_FL = FKDef.genmTesuuryoFl.Senpou Then
                     lbl.Text = "先方負担"
                 Else : lbl.Text = "当方負担"
                 End If

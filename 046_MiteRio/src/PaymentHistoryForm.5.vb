@@ -70,7 +70,7 @@ Partial Public Class PaymentHistoryForm
 
             iRtn = gcnnMain.ExecuteAdapter(strSQL.ToString(), dtsData, "")
 
-            If iRtn <> Com01Def.Com01Err.Nor Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
                 If iRtn = Com01Def.Com01Err.Inv Then
                     ' This path returns 15 with no message, so the caller must not rely on
                     ' PO_ErrMsg to detect the failure.
@@ -445,7 +445,7 @@ Partial Public Class PaymentHistoryForm
                 ' For a weekly closing type the date gets a weekday suffix. The date part uses
                 ' invariant formatting, while "(ddd)" follows the current culture, so the weekday
                 ' name is localized.
-                If m_Sirsk.SIME_TYPE = FlagDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     Dim dteWK As DateTime
                     dteWK = Com06.Com06_ToDate(.DEN_YMD, Com06.DATESTR_TYPE.YMD)
                     VoucherDateLabel.Text = dteWK.ToString("yyyy/MM/dd", Globalization.DateTimeFormatInfo.InvariantInfo) & dteWK.ToString("(ddd)")
@@ -453,7 +453,7 @@ Partial Public Class PaymentHistoryForm
                     VoucherDateLabel.Text = Com06.ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 End If
 
-                If m_Sirsk.SIME_TYPE = FlagDefinitions.genmSimeType.Syu Then
+                If m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu Then
                     Dim dteWK As DateTime
                     ' SIME_YMD is passed through Com06_99toDD before parsing, so a stored closing
                     ' date that cannot be parsed directly is still shown.

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Input
 #End Region
 Partial Public Class PaymentHistoryForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "列挙子宣言"
     ''' <summary>
@@ -71,7 +71,7 @@ Partial Public Class PaymentHistoryForm
         Public KAZEI_RM As String '課税略名
         Public KOZA_CD As String '口座コード
         Public KOZA_NM As String '口座名
-        Public KOZA_SYU As FlagDefinitions.genmKozaSyu '口座種別
+        Public KOZA_SYU As FKDef.genmKozaSyu '口座種別
         Public TEG_NO As String '手形番号
         Public FUR_YMD As String '振出日
         Public TEG_YMD As String '手形期日
@@ -97,7 +97,7 @@ Partial Public Class PaymentHistoryForm
         Public JIGYOU_CD As String '事業コード
         Public JIGYOU_RM As String '事業略名
         Public SIME_YMD As String '締め日
-        Public SHADEN_SYU_FL As FlagDefinitions.genmNyuShaDenSyuFl '入出金伝票種別フラグ
+        Public SHADEN_SYU_FL As FKDef.genmNyuShaDenSyuFl '入出金伝票種別フラグ
         Public TEKI_CD As String '摘要コード
         Public TEKI_NM1 As String '摘要名１
         Public TEKI_NM2 As String '摘要名２
@@ -106,9 +106,9 @@ Partial Public Class PaymentHistoryForm
         Public FILE_PATH As String 'ファイルパス
         Public FB_FL As Integer 'ＦＢフラグ
         Public DENH_FL As Integer '電発フラグ
-        Public TENSO_FL As FlagDefinitions.genmTensoFl '転送フラグ
+        Public TENSO_FL As FKDef.genmTensoFl '転送フラグ
         Public SIH_FL As Integer '支払更新済フラグ
-        Public LOG_FL As FlagDefinitions.genmLogKbn 'ログフラグ
+        Public LOG_FL As FKDef.genmLogKbn 'ログフラグ
         Public MNT_YMD As String 'メンテナンス日
         Public MNT_PG_ID As String 'メンテナンス時プログラムID
         Public MNT_PC_NM As String 'メンテナンス時端末コード

@@ -40,7 +40,7 @@ Partial Public Class FRM_LU54_001
     ''' Each program ID and exe name form a pair for the same entry program, so change both
     ''' together.
     ''' </summary>
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"
+    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"
 
     '販売伝票入力
     '販売一覧表遷移用
@@ -49,7 +49,7 @@ Partial Public Class FRM_LU54_001
     ''' This pair keeps the same pattern as the order pair above; the ID and exe name must still
     ''' match each other.
     ''' </summary>
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
 
     '販売伝票入力
     '在庫移動一覧表遷移用
@@ -58,21 +58,21 @@ Partial Public Class FRM_LU54_001
     ''' Stock transfer slips use this pair, so edit it together with the stock transfer permission
     ''' setting below.
     ''' </summary>
-    Private Const C_HTU_EXENAME As String = "SeldaFen_D21.exe"
+    Private Const C_HTU_EXENAME As String = "FkHb_D21.exe"
 
     '仕入伝票入力
     Private Const C_SIR_PGID As String = "D31"
     ''' <summary>
     ''' Purchase slips use this pair.
     ''' </summary>
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
 
     '商品製造伝票入力
     Private Const C_PRD_PGID As String = "D61"
     ''' <summary>
     ''' Production slips use this pair.
     ''' </summary>
-    Private Const C_PRD_EXENAME As String = "SeldaFen_D61.exe"
+    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"
 
     'EXCELシート名(明細)
     Private Const C_XLS_SHEET_NM_MEI As String = "伝票リレー一覧表"

@@ -2,7 +2,7 @@ Option Explicit On
 Imports FarPoint.Win
 
 Partial Public Class CollectionMethodForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
     Private Const C_STYLENAME_DELCHK As String = "styDelChk"
@@ -478,13 +478,13 @@ Partial Public Class CollectionMethodForm
                             ' base amount (10), Ritu enables only the ratio (11), and any other
                             ' code locks both. A field that gets locked here is always reset to 0.
                             Select Case CInt(.Cells(m_curRow, 8).Value)
-                                Case AllocationDefinitions.genmHaibunHouFl.Over       '”-”
+                                Case FKDef.genmHaibunHouFl.Over       '”-”
                                     '基準額 入力状態
                                     SpdComm.SetCellState(spdMaster.ActiveSheet, m_curRow, 10, SpdComm.genmCellState.Editable_NoSkip)
                                     '配分額 非入力状態
                                     SpdComm.SetCellState(spdMaster.ActiveSheet, m_curRow, 11, SpdComm.genmCellState.UnEditable_Skip)
                                     .Cells(m_curRow, 11).Value = 0
-                                Case AllocationDefinitions.genmHaibunHouFl.Ritu       '”/”
+                                Case FKDef.genmHaibunHouFl.Ritu       '”/”
                                     '基準額 非入力状態
                                     SpdComm.SetCellState(spdMaster.ActiveSheet, m_curRow, 10, SpdComm.genmCellState.UnEditable_Skip)
                                     .Cells(m_curRow, 10).Value = 0
@@ -533,7 +533,7 @@ Partial Public Class CollectionMethodForm
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 1, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 1, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     '行の色を変える
-                    .RowHeader.Rows(m_curRow).BackColor = CommonFunctions.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                 Else
                     '回収・支払方法情報.マスタデータのセル単位ロック処理を呼び出し後、処理を抜ける
                     If SetSpdCellLock(PI_Row, strErrFuncNm) < 0 Then

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class CollectionMethodForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 #End Region
@@ -179,7 +179,7 @@ Partial Public Class CollectionMethodForm
         Try
 
             'コンボボックスドロップダウン中の場合は終了
-            If ControlHelper.GetCustomControlIsDroppedDown(sender) = True Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then
                 Exit Try
             End If
 
@@ -487,7 +487,7 @@ Partial Public Class CollectionMethodForm
             ' FK01_FncToTopGamenEx is called.
             If CInt(e.Result) < 0 Then
                 Call SubChangeMode(MyMode.InitErr)
-                CommonFunctions.FK01_FncToTopGamenEx(Me.Handle, L_WK_MSG)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, L_WK_MSG)
                 Exit Try
             End If
 
@@ -557,7 +557,7 @@ Partial Public Class CollectionMethodForm
                             L_WK_START = 0
                         ElseIf CInt(.Cells(L_i, 2).Value) = 1 Then
                             If L_WK_COLOR = Color.White Then
-                                L_WK_COLOR = CommonFunctions.gcolorLightBlue
+                                L_WK_COLOR = FK01.gcolorLightBlue
                                 .Cells(L_WK_START, 0, L_i - 1, .ColumnCount - 1).BackColor = L_WK_COLOR
                             Else
                                 L_WK_COLOR = Color.White
@@ -570,7 +570,7 @@ Partial Public Class CollectionMethodForm
                     ' the final row itself has LINE_NO 1, which means the last group is a single
                     ' row.
                     If L_WK_COLOR = Color.White And CInt(.Cells(.RowCount - 1, 2).Value) = 1 Then
-                        L_WK_COLOR = CommonFunctions.gcolorLightBlue
+                        L_WK_COLOR = FK01.gcolorLightBlue
                         .Cells(L_WK_START, 0, .RowCount - 1, .ColumnCount - 1).BackColor = L_WK_COLOR
                     End If
                 End If

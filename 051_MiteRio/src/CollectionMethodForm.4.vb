@@ -5,7 +5,7 @@ Imports MiteRio.AllocationDefinitions
 #End Region
 
 Partial Public Class CollectionMethodForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Appended directly to gstrXlsDirNm, so it begins with its own separator.

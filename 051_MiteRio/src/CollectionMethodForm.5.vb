@@ -1,5 +1,5 @@
 Partial Public Class CollectionMethodForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
 

@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class CollectionMethodForm
 
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
     Private m_kaisyuData As List(Of CollectionMethodRepository.CollectionMethodRecord)
     Private m_curRow As Integer
@@ -131,7 +131,7 @@ Partial Public Class CollectionMethodForm
                 Exit Sub
             End If
 
-            ControlHelper.SetShortcuts(Me, GcShortcut1, {NameOf(txtItiranNum), NameOf(cboItiranCombo)}, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, {NameOf(txtItiranNum), NameOf(cboItiranCombo)}, True)
 
             strMsgTitle = ""
 
@@ -206,7 +206,7 @@ Partial Public Class CollectionMethodForm
     End Sub
 
     Private Sub FRM_M23_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode
@@ -404,8 +404,8 @@ EndSub:
                 End If
 
                 '支払方法に対応する入力項目の書式
-                Select Case CType(.Cells(PI_Row, 8).Value, AllocationDefinitions.genmHaibunHouFl)
-                    Case AllocationDefinitions.genmHaibunHouFl.Over
+                Select Case CType(.Cells(PI_Row, 8).Value, FKDef.genmHaibunHouFl)
+                    Case FKDef.genmHaibunHouFl.Over
                         '分割基準：一定額（循環あり）
                         SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_Row, 10, SpdComm.genmCellState.Editable_NoSkip)
                         SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_Row, 11, SpdComm.genmCellState.UnEditable_Skip)
@@ -413,7 +413,7 @@ EndSub:
                         ' for a split basis it does not use.
                         .Cells(PI_Row, 11).Value = 0
 
-                    Case AllocationDefinitions.genmHaibunHouFl.Ritu
+                    Case FKDef.genmHaibunHouFl.Ritu
                         '分割基準：％（循環あり）
                         SpdComm.SetCellState(Me.spdMaster.ActiveSheet, PI_Row, 10, SpdComm.genmCellState.UnEditable_Skip)
                         .Cells(PI_Row, 10).Value = 0

@@ -55,15 +55,15 @@ Module MDL_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            GlobalSettings.gstrPgID = ProgramId
+            FK01.gstrPgID = ProgramId
 
             ' 初期処理
-            If GlobalSettings.FK01_Initialize(True, W_ERR_MSG) <> 0 Then
+            If FK01.FK01_Initialize(True, W_ERR_MSG) <> 0 Then
                 Exit Sub
             End If
 
             ' 起動ログ
-            GlobalSettings.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             ' フォーム起動
             Dim FRM_C81_001 As FRM_C81_001 = New FRM_C81_001
@@ -76,7 +76,7 @@ Module MDL_Main
             End If
 
             ' 終了処理
-            GlobalSettings.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = (New System.Diagnostics.StackTrace).GetFrame(0)

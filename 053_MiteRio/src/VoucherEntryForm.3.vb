@@ -54,7 +54,7 @@ Partial Public Class VoucherEntryForm
             ' Each INI value is applied only when the read returns 0 and the text is numeric. A
             ' numeric string outside the Integer range makes CInt throw, which ends in the message
             ' box.
-            If IniFileAccess.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) = 0 Then
                 If IsNumeric(strBuf) = True Then
                     Select Case (CInt(strBuf))
                         Case (FormWindowState.Minimized)
@@ -65,27 +65,27 @@ Partial Public Class VoucherEntryForm
                         Case Else
                             ' Left, Top, Width and Height are applied one by one, so a missing key
                             ' keeps the designer value for that item alone.
-                            If IniFileAccess.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0 Then
                                 If IsNumeric(strBuf) = True Then
                                     Me.Left = CInt(strBuf)
                                 End If
 
                             End If
 
-                            If IniFileAccess.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0 Then
                                 If IsNumeric(strBuf) = True Then
                                     Me.Top = CInt(strBuf)
                                 End If
 
                             End If
 
-                            If IniFileAccess.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0 Then
                                 If IsNumeric(strBuf) = True Then
                                     Me.Width = CInt(strBuf)
                                 End If
                             End If
 
-                            If IniFileAccess.Com05_IniGet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) = 0 Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) = 0 Then
                                 If IsNumeric(strBuf) = True Then
                                     Me.Height = CInt(strBuf)
                                 End If
@@ -118,11 +118,11 @@ Partial Public Class VoucherEntryForm
         Try
             ' All five values are written whatever the window state. Load reads the position and
             ' size back only for the normal state.
-            IniFileAccess.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-            IniFileAccess.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            IniFileAccess.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            IniFileAccess.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            IniFileAccess.Com05_IniSet(GlobalSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
         Catch ex As Exception
         End Try
@@ -156,7 +156,7 @@ Partial Public Class VoucherEntryForm
             ' 上段各ラベルの設定
             '''''''''''''''''''''''''''''''''''''''''''''''''''''
             ' 部門利用ラベル設定'20170206
-            If GlobalSettings.gunySIWAKE_BMN = EntryDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' The label reflects the global department setting, which also hides the
                 ' department fields further down.
                 lblBmnSiyo.Text = "有り"
@@ -200,11 +200,11 @@ Partial Public Class VoucherEntryForm
                 ' 現預掛区分
                 With .AccountList(g_nKmkLstIdx)
                     Select Case .C06_GENKAKE_FL
-                        Case EntryDefinitions.genmGenKakeFl.Kake
+                        Case FKDef.genmGenKakeFl.Kake
                             lblGenkakeFl.Text = "掛"
-                        Case EntryDefinitions.genmGenKakeFl.Cash
+                        Case FKDef.genmGenKakeFl.Cash
                             lblGenkakeFl.Text = "現金"
-                        Case EntryDefinitions.genmGenKakeFl.Mae
+                        Case FKDef.genmGenKakeFl.Mae
                             ' For advance payments the sign field decides the label: nonzero shows
                             ' 前受, zero shows 前払.
                             If .C06_MUKE_FUGO <> 0 Then
@@ -359,7 +359,7 @@ Partial Public Class VoucherEntryForm
             End With
 
             ''''''20170206
-            If GlobalSettings.gunySIWAKE_BMN <> EntryDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN <> FKDef.genmSiwakeBmn.Ari Then
                 '部門コード
                 'chk部門１
                 With chkKariBmnFl

@@ -283,7 +283,7 @@ Partial Public Class VoucherEntryForm
         cboFusen2.KeyDown
 
         ' While the list is open, Delete and Backspace are left to the list itself.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) Then Return
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then Return
 
         Select Case e.KeyCode
             Case Keys.Delete, Keys.Back
@@ -647,7 +647,7 @@ Partial Public Class VoucherEntryForm
             s_SetShortcutKey.Clear()
 
             '登録するショートカットキーをコマンド名で指定
-            Call ControlDefinitions.SetShortcuts(Me, GcShortcut1, s_SetShortcutKey.ToArray, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, s_SetShortcutKey.ToArray, True)
             SetShortcutsAll = 0
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this function itself. The message names this class

@@ -12,10 +12,10 @@ Public Class YayoiJournalRepository
 
     Private Const C_CLASS_NAME As String = "CLS_C81_Yayoi"
 
-    Private m_Com01 As DbSession
+    Private m_Com01 As Com01
 
   
-    Public Sub New(ByRef PI_Com01 As DbSession)
+    Public Sub New(ByRef PI_Com01 As Com01)
 
         ' A Nothing session is rejected here so the other methods can use m_Com01 without checking
         ' it.
@@ -91,12 +91,12 @@ Public Class YayoiJournalRepository
         'Ｃ０６伝票区分マスタ情報
         Public C06_DENKU_CD As String
         Public C06_DENKU_RM As String
-        Public C06_GENKAKE_FL As EntryDefinitions.genmGenKakeFl   '原稼負債
+        Public C06_GENKAKE_FL As FKDef.genmGenKakeFl   '原稼負債
         Public C06_URIK_FUGO As Integer             '売上計上符号
         Public C06_KAIK_FUGO As Integer             '売掛金計上符号
         Public C06_MUKE_FUGO As Integer             '未収入金計上符号
         Public C06_MHAR_FUGO As Integer             '前払金計上符号
-        Public C06_UTIWAKE_FL As EntryDefinitions.genmUtiwakeFl
+        Public C06_UTIWAKE_FL As FKDef.genmUtiwakeFl
 
         'C06_DENKU からC81_YAYOIを新規レコード作成する場合の初期値としての設定値
         Public Sub Initialize()
@@ -152,12 +152,12 @@ Public Class YayoiJournalRepository
             DelChk = True
             C06_DENKU_CD = ""
             C06_DENKU_RM = ""
-            C06_GENKAKE_FL = EntryDefinitions.genmGenKakeFl.None
+            C06_GENKAKE_FL = FKDef.genmGenKakeFl.None
             C06_URIK_FUGO = 0
             C06_KAIK_FUGO = 0
             C06_MUKE_FUGO = 0
             C06_MHAR_FUGO = 0
-            C06_UTIWAKE_FL = EntryDefinitions.genmUtiwakeFl.Nasi
+            C06_UTIWAKE_FL = FKDef.genmUtiwakeFl.Nasi
         End Sub
 
     End Structure
@@ -183,7 +183,7 @@ Public Class YayoiJournalRepository
         ' -255 otherwise.
         GetMstLst = -255
 
-        Dim err As DbDefinitions.Com01Err
+        Dim err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim tGetStruct As New YayoiJournalRecord
@@ -209,8 +209,8 @@ Public Class YayoiJournalRepository
             ds = New DataSet
             err = m_Com01.ExecuteAdapter(strSQL, ds, "")
 
-            If err <> DbDefinitions.Com01Err.Ok Then
-                If err = DbDefinitions.Com01Err.Inv Then
+            If err <> Com01Def.Com01Err.Ok Then
+                If err = Com01Def.Com01Err.Inv Then
                     GetMstLst = 15
                 Else
                     PO_ErrMsg = "弥生仕訳マスタの読み込みに失敗しました。"
@@ -282,21 +282,21 @@ Public Class YayoiJournalRepository
         ' those types as rows it can create.
         strSQL += "   YSM.TENKI_KBN = " & PI_TenkiKbn & ") "
         strSQL += "WHERE "
-        strSQL += " DK.SIWAKE_FL = " & CInt(EntryDefinitions.genmSiwakeFL.SiyouSiwake) & " AND "
-        strSQL += " DK.SIYO_KBN = " & CInt(EntryDefinitions.genmSiyoKbn.Siyou) & " AND "
+        strSQL += " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFL.SiyouSiwake) & " AND "
+        strSQL += " DK.SIYO_KBN = " & CInt(FKDef.genmSiyoKbn.Siyou) & " AND "
 
 
         ' An empty second category selects one category with an equality test; otherwise both
         ' categories are matched with IN.
         If PI_DenBnrCd2 = "" Then
-            strSQL += " DK.DEN_BNR_CD = '" & SqlEscaper.Com06_ForSql(PI_DenBnrCd, False) & "' AND "
+            strSQL += " DK.DEN_BNR_CD = '" & Com06.Com06_ForSql(PI_DenBnrCd, False) & "' AND "
         Else
-            strSQL += " DK.DEN_BNR_CD IN ('" & SqlEscaper.Com06_ForSql(PI_DenBnrCd, False) & "', '" & SqlEscaper.Com06_ForSql(PI_DenBnrCd2, False) & "') AND "
+            strSQL += " DK.DEN_BNR_CD IN ('" & Com06.Com06_ForSql(PI_DenBnrCd, False) & "', '" & Com06.Com06_ForSql(PI_DenBnrCd2, False) & "') AND "
         End If
 
         ' The company code comes from GlobalSettings rather than a parameter, so only the current
         ' company's voucher types are listed.
-        strSQL += " DK.KAISYA_CD = '" & SqlEscaper.Com06_ForSql(GlobalSettings.gstrKaiCd, False) & "' "
+        strSQL += " DK.KAISYA_CD = '" & Com06.Com06_ForSql(FK01.gstrKaiCd, False) & "' "
 
         strSQL += "ORDER BY "
         strSQL += " DK.DENKU_CD "
@@ -375,12 +375,12 @@ Public Class YayoiJournalRepository
         ' a template row exists.
         PO_Struct.C06_DENKU_CD = CStr(PI_dr("C06_DENKU_CD")).Trim
         PO_Struct.C06_DENKU_RM = CStr(PI_dr("C06_DENKU_RM")).Trim
-        PO_Struct.C06_GENKAKE_FL = CType(CInt(PI_dr("C06_GENKAKE_FL")), EntryDefinitions.genmGenKakeFl)
+        PO_Struct.C06_GENKAKE_FL = CType(CInt(PI_dr("C06_GENKAKE_FL")), FKDef.genmGenKakeFl)
         PO_Struct.C06_URIK_FUGO = CInt(PI_dr("C06_URIK_FUGO"))
         PO_Struct.C06_KAIK_FUGO = CInt(PI_dr("C06_KAIK_FUGO"))
         PO_Struct.C06_MUKE_FUGO = CInt(PI_dr("C06_MUKE_FUGO"))
         PO_Struct.C06_MHAR_FUGO = CInt(PI_dr("C06_MHAR_FUGO"))
-        PO_Struct.C06_UTIWAKE_FL = CType(CInt(PI_dr("C06_UTIWAKE_FL")), EntryDefinitions.genmUtiwakeFl)
+        PO_Struct.C06_UTIWAKE_FL = CType(CInt(PI_dr("C06_UTIWAKE_FL")), FKDef.genmUtiwakeFl)
 
     End Sub
 
@@ -677,7 +677,7 @@ Public Class YayoiJournalRepository
         ' every failure case.
         Lock_C81_YAYOI = -255
 
-        Dim err As DbDefinitions.Com01Err
+        Dim err As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -693,13 +693,13 @@ Public Class YayoiJournalRepository
             strSQL += "SELECT CNTER FROM C81_YAYOI WITH (UPDLOCK) "
             strSQL += "WHERE "
             strSQL += " TENKI_KBN = " & PI_TenkiKbn & " AND "
-            strSQL += " DENKU_CD = '" & SqlEscaper.Com06_ForSql(PI_DenkuCd, False) & "' AND "
-            strSQL += " KAISYA_CD = '" & SqlEscaper.Com06_ForSql(PI_KaisyaCd, False) & "' "
+            strSQL += " DENKU_CD = '" & Com06.Com06_ForSql(PI_DenkuCd, False) & "' AND "
+            strSQL += " KAISYA_CD = '" & Com06.Com06_ForSql(PI_KaisyaCd, False) & "' "
 
             ds = New DataSet
             err = m_Com01.ExecuteAdapter(strSQL, ds, "")
 
-            If err <> DbDefinitions.Com01Err.Ok Then
+            If err <> Com01Def.Com01Err.Ok Then
 
                 If err = Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため更新できません。" & vbCrLf &
@@ -710,7 +710,7 @@ Public Class YayoiJournalRepository
                     PO_ErrMsg = "対象の弥生仕訳マスタは他端末もしくは自端末により削除されています。" & vbCrLf &
                                 "(弥生仕訳マスタ　転記種類[" & PI_TenkiKbn & "]　伝区コード[" & PI_DenkuCd & "])"
 
-                ElseIf err <> DbDefinitions.Com01Err.Ok Then
+                ElseIf err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "対象の弥生仕訳マスタのロックに失敗しました。" & vbCrLf &
                                 "(弥生仕訳マスタ　転記種類[" & PI_TenkiKbn & "]　伝区コード[" & PI_DenkuCd & "])"
                 End If
@@ -759,7 +759,7 @@ Public Class YayoiJournalRepository
 
         Try
 
-            Dim err As DbDefinitions.Com01Err
+            Dim err As Com01Def.Com01Err
             Dim strSQL As String
             Dim ln As Integer
 
@@ -815,54 +815,54 @@ Public Class YayoiJournalRepository
             ' Key values come straight from the struct. A record built from a missing template row
             ' keeps the empty KAISYA_CD and DENKU_CD set by Initialize, so the caller must fill
             ' the key fields before an Add.
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KAISYA_CD, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KAISYA_CD, False) & "', "
             strSQL += " " & PI_Struct.TENKI_KBN & ", "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.DENKU_CD, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.SIKIBETU_FL, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.DENPYO_NO, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KESSAN, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.DENPYO_YMD, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.DENKU_CD, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.SIKIBETU_FL, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.DENPYO_NO, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KESSAN, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.DENPYO_YMD, False) & "', "
             ' Columns written with an N prefix take Unicode literals and the others take plain
             ' literals. A column moved to the Unicode set needs the prefix both here and in
             ' Update_C81_YAYOI.
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_KMK, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_HJO, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_BMN, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_ZEIKBN, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_GAK, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_ZEI, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_KMK, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_HJO, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_BMN, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_ZEIKBN, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_GAK, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_ZEI, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.TEKIYOU, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.BANGOU, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.KIJITU, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KARI_KMK, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KARI_HJO, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KARI_BMN, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KARI_ZEIKBN, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KARI_GAK, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KARI_ZEI, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KASI_KMK, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KASI_HJO, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KASI_BMN, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KASI_ZEIKBN, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KASI_GAK, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KASI_ZEI, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.TEKIYOU, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.BANGOU, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.KIJITU, False) & "', "
             strSQL += " " & PI_Struct.TORI_TYPE & ", "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.SEISEIMOTO, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.SEISEIMOTO, False) & "', "
             strSQL += " " & PI_Struct.FUSEN1 & ", "
             strSQL += " " & PI_Struct.FUSEN2 & ", "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.TYOUSEI, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.MEMO, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.TYOUSEI, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.MEMO, False) & "', "
             strSQL += " " & PI_Struct.KARI_HJO_FL & ", "
             strSQL += " " & PI_Struct.KASI_HJO_FL & ", "
             strSQL += " " & PI_Struct.KARI_BMN_FL & ", "
             strSQL += " " & PI_Struct.KASI_BMN_FL & ", "
             strSQL += " " & PI_Struct.KARI_BUN_FL & ", "
             strSQL += " " & PI_Struct.KASI_BUN_FL & ", "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_BUN_KMK1, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_BUN_KMK2, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_BUN_KMK1, False) & "', "
-            strSQL += " N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_BUN_KMK2, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KARI_BUN_KMK1, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KARI_BUN_KMK2, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KASI_BUN_KMK1, False) & "', "
+            strSQL += " N'" & Com06.Com06_ForSql(PI_Struct.KASI_BUN_KMK2, False) & "', "
             strSQL += " " & PI_Struct.KARI_ZEI_ZERO_FL & ", "
             strSQL += " " & PI_Struct.KASI_ZEI_ZERO_FL & ", "
             ' TRK_YMD and MNT_YMD both receive PI_MntYmd, so a new row starts with equal creation
             ' and maintenance stamps.
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_MntYmd, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_MntYmd, False) & "', "
-            strSQL += " '" & SqlEscaper.Com06_ForSql(PI_Struct.INPMAN, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', "
+            strSQL += " '" & Com06.Com06_ForSql(PI_Struct.INPMAN, False) & "', "
             ' A new row starts its update counter at 0, and Update_C81_YAYOI raises it by one on
             ' each save.
             strSQL += " " & 0 & " "
@@ -870,16 +870,16 @@ Public Class YayoiJournalRepository
 
             err = m_Com01.RunSql(strSQL, ln)
 
-            If err <> DbDefinitions.Com01Err.Ok Then
+            If err <> Com01Def.Com01Err.Ok Then
                 ' PrKeyErr means a row with the same company, TENKI_KBN and DENKU_CD already
                 ' exists. The result stays -255, and only the message tells this case apart.
-                If err = DbDefinitions.Com01Err.PrKeyErr Then
+                If err = Com01Def.Com01Err.PrKeyErr Then
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf &
                                 "(弥生仕訳マスタ　転記種類[" & PI_Struct.TENKI_KBN & "]　伝区コード[" & PI_Struct.DENKU_CD & "])"
-                ElseIf err = DbDefinitions.Com01Err.LockErr Then
+                ElseIf err = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf &
                                 "(弥生仕訳マスタ　転記種類[" & PI_Struct.TENKI_KBN & "]　伝区コード[" & PI_Struct.DENKU_CD & "])"
-                ElseIf err <> DbDefinitions.Com01Err.Ok Then
+                ElseIf err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "弥生仕訳マスタの追加に失敗しました。" & vbCrLf &
                                 "(弥生仕訳マスタ　転記種類[" & PI_Struct.TENKI_KBN & "]　伝区コード[" & PI_Struct.DENKU_CD & "])"
                 End If
@@ -906,7 +906,7 @@ Public Class YayoiJournalRepository
 
         Try
 
-            Dim err As DbDefinitions.Com01Err
+            Dim err As Com01Def.Com01Err
             Dim strSQL As String
             Dim ln As Integer
 
@@ -916,60 +916,60 @@ Public Class YayoiJournalRepository
             ' The key columns KAISYA_CD, TENKI_KBN and DENKU_CD and the creation stamp TRK_YMD are
             ' never changed by an update.
             strSQL += "UPDATE C81_YAYOI SET "
-            strSQL += " SIKIBETU_FL = '" & SqlEscaper.Com06_ForSql(PI_Struct.SIKIBETU_FL, False) & "', "
-            strSQL += " DENPYO_NO = '" & SqlEscaper.Com06_ForSql(PI_Struct.DENPYO_NO, False) & "', "
-            strSQL += " KESSAN = '" & SqlEscaper.Com06_ForSql(PI_Struct.KESSAN, False) & "', "
-            strSQL += " DENPYO_YMD = '" & SqlEscaper.Com06_ForSql(PI_Struct.DENPYO_YMD, False) & "', "
-            strSQL += " KARI_KMK = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_KMK, False) & "', "
-            strSQL += " KARI_HJO = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_HJO, False) & "', "
-            strSQL += " KARI_BMN = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_BMN, False) & "', "
-            strSQL += " KARI_ZEIKBN = '" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_ZEIKBN, False) & "', "
-            strSQL += " KARI_GAK = '" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_GAK, False) & "', "
-            strSQL += " KARI_ZEI = '" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_ZEI, False) & "', "
-            strSQL += " KASI_KMK = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_KMK, False) & "', "
-            strSQL += " KASI_HJO = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_HJO, False) & "', "
-            strSQL += " KASI_BMN = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_BMN, False) & "', "
-            strSQL += " KASI_ZEIKBN = '" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_ZEIKBN, False) & "', "
-            strSQL += " KASI_GAK = '" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_GAK, False) & "', "
-            strSQL += " KASI_ZEI = '" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_ZEI, False) & "', "
-            strSQL += " TEKIYOU = N'" & SqlEscaper.Com06_ForSql(PI_Struct.TEKIYOU, False) & "', "
-            strSQL += " BANGOU = '" & SqlEscaper.Com06_ForSql(PI_Struct.BANGOU, False) & "', "
-            strSQL += " KIJITU = '" & SqlEscaper.Com06_ForSql(PI_Struct.KIJITU, False) & "', "
+            strSQL += " SIKIBETU_FL = '" & Com06.Com06_ForSql(PI_Struct.SIKIBETU_FL, False) & "', "
+            strSQL += " DENPYO_NO = '" & Com06.Com06_ForSql(PI_Struct.DENPYO_NO, False) & "', "
+            strSQL += " KESSAN = '" & Com06.Com06_ForSql(PI_Struct.KESSAN, False) & "', "
+            strSQL += " DENPYO_YMD = '" & Com06.Com06_ForSql(PI_Struct.DENPYO_YMD, False) & "', "
+            strSQL += " KARI_KMK = N'" & Com06.Com06_ForSql(PI_Struct.KARI_KMK, False) & "', "
+            strSQL += " KARI_HJO = N'" & Com06.Com06_ForSql(PI_Struct.KARI_HJO, False) & "', "
+            strSQL += " KARI_BMN = N'" & Com06.Com06_ForSql(PI_Struct.KARI_BMN, False) & "', "
+            strSQL += " KARI_ZEIKBN = '" & Com06.Com06_ForSql(PI_Struct.KARI_ZEIKBN, False) & "', "
+            strSQL += " KARI_GAK = '" & Com06.Com06_ForSql(PI_Struct.KARI_GAK, False) & "', "
+            strSQL += " KARI_ZEI = '" & Com06.Com06_ForSql(PI_Struct.KARI_ZEI, False) & "', "
+            strSQL += " KASI_KMK = N'" & Com06.Com06_ForSql(PI_Struct.KASI_KMK, False) & "', "
+            strSQL += " KASI_HJO = N'" & Com06.Com06_ForSql(PI_Struct.KASI_HJO, False) & "', "
+            strSQL += " KASI_BMN = N'" & Com06.Com06_ForSql(PI_Struct.KASI_BMN, False) & "', "
+            strSQL += " KASI_ZEIKBN = '" & Com06.Com06_ForSql(PI_Struct.KASI_ZEIKBN, False) & "', "
+            strSQL += " KASI_GAK = '" & Com06.Com06_ForSql(PI_Struct.KASI_GAK, False) & "', "
+            strSQL += " KASI_ZEI = '" & Com06.Com06_ForSql(PI_Struct.KASI_ZEI, False) & "', "
+            strSQL += " TEKIYOU = N'" & Com06.Com06_ForSql(PI_Struct.TEKIYOU, False) & "', "
+            strSQL += " BANGOU = '" & Com06.Com06_ForSql(PI_Struct.BANGOU, False) & "', "
+            strSQL += " KIJITU = '" & Com06.Com06_ForSql(PI_Struct.KIJITU, False) & "', "
             strSQL += " TORI_TYPE = " & PI_Struct.TORI_TYPE & ", "
-            strSQL += " SEISEIMOTO = '" & SqlEscaper.Com06_ForSql(PI_Struct.SEISEIMOTO, False) & "', "
+            strSQL += " SEISEIMOTO = '" & Com06.Com06_ForSql(PI_Struct.SEISEIMOTO, False) & "', "
             strSQL += " FUSEN1 = " & PI_Struct.FUSEN1 & ", "
             strSQL += " FUSEN2 = " & PI_Struct.FUSEN2 & ", "
-            strSQL += " TYOUSEI = '" & SqlEscaper.Com06_ForSql(PI_Struct.TYOUSEI, False) & "', "
-            strSQL += " MEMO = N'" & SqlEscaper.Com06_ForSql(PI_Struct.MEMO, False) & "', "
+            strSQL += " TYOUSEI = '" & Com06.Com06_ForSql(PI_Struct.TYOUSEI, False) & "', "
+            strSQL += " MEMO = N'" & Com06.Com06_ForSql(PI_Struct.MEMO, False) & "', "
             strSQL += " KARI_HJO_FL = " & PI_Struct.KARI_HJO_FL & ", "
             strSQL += " KASI_HJO_FL = " & PI_Struct.KASI_HJO_FL & ", "
             strSQL += " KARI_BMN_FL = " & PI_Struct.KARI_BMN_FL & ", "
             strSQL += " KASI_BMN_FL = " & PI_Struct.KASI_BMN_FL & ", "
             strSQL += " KARI_BUN_FL = " & PI_Struct.KARI_BUN_FL & ", "
             strSQL += " KASI_BUN_FL = " & PI_Struct.KASI_BUN_FL & ", "
-            strSQL += " KARI_BUN_KMK1 = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_BUN_KMK1, False) & "', "
-            strSQL += " KARI_BUN_KMK2 = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KARI_BUN_KMK2, False) & "', "
-            strSQL += " KASI_BUN_KMK1 = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_BUN_KMK1, False) & "', "
-            strSQL += " KASI_BUN_KMK2 = N'" & SqlEscaper.Com06_ForSql(PI_Struct.KASI_BUN_KMK2, False) & "', "
+            strSQL += " KARI_BUN_KMK1 = N'" & Com06.Com06_ForSql(PI_Struct.KARI_BUN_KMK1, False) & "', "
+            strSQL += " KARI_BUN_KMK2 = N'" & Com06.Com06_ForSql(PI_Struct.KARI_BUN_KMK2, False) & "', "
+            strSQL += " KASI_BUN_KMK1 = N'" & Com06.Com06_ForSql(PI_Struct.KASI_BUN_KMK1, False) & "', "
+            strSQL += " KASI_BUN_KMK2 = N'" & Com06.Com06_ForSql(PI_Struct.KASI_BUN_KMK2, False) & "', "
             strSQL += " KARI_ZEI_ZERO_FL = " & PI_Struct.KARI_ZEI_ZERO_FL & ", "
             strSQL += " KASI_ZEI_ZERO_FL = " & PI_Struct.KASI_ZEI_ZERO_FL & ", "
-            strSQL += " MNT_YMD = '" & SqlEscaper.Com06_ForSql(PI_MntYmd, False) & "', "
-            strSQL += " INPMAN = '" & SqlEscaper.Com06_ForSql(PI_Struct.INPMAN, False) & "', "
+            strSQL += " MNT_YMD = '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', "
+            strSQL += " INPMAN = '" & Com06.Com06_ForSql(PI_Struct.INPMAN, False) & "', "
             ' The counter is raised in SQL on every update. That is what lets the CNTER comparison
             ' in Lock_C81_YAYOI detect a save made by another session.
             strSQL += " CNTER = (CNTER + 1) "
             strSQL += "WHERE "
             strSQL += " TENKI_KBN = " & PI_Struct.TENKI_KBN & " AND "
-            strSQL += " DENKU_CD = '" & SqlEscaper.Com06_ForSql(PI_Struct.DENKU_CD, False) & "' AND "
-            strSQL += " KAISYA_CD = '" & SqlEscaper.Com06_ForSql(PI_Struct.KAISYA_CD, False) & "' "
+            strSQL += " DENKU_CD = '" & Com06.Com06_ForSql(PI_Struct.DENKU_CD, False) & "' AND "
+            strSQL += " KAISYA_CD = '" & Com06.Com06_ForSql(PI_Struct.KAISYA_CD, False) & "' "
 
             err = m_Com01.RunSql(strSQL, ln)
 
-            If err = DbDefinitions.Com01Err.LockErr Then
+            If err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                             "(弥生仕訳マスタ　転記種類[" & PI_Struct.TENKI_KBN & "]　伝区コード[" & PI_Struct.DENKU_CD & "])"
                 Exit Try
-            ElseIf err <> DbDefinitions.Com01Err.Ok Then
+            ElseIf err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "弥生仕訳マスタの更新に失敗しました。" & vbCrLf &
                             "(弥生仕訳マスタ　転記種類[" & PI_Struct.TENKI_KBN & "]　伝区コード[" & PI_Struct.DENKU_CD & "])"
                 Exit Try
@@ -1001,7 +1001,7 @@ Public Class YayoiJournalRepository
 
         Try
 
-            Dim err As DbDefinitions.Com01Err
+            Dim err As Com01Def.Com01Err
             Dim strSQL As String
             Dim ln As Integer
 
@@ -1011,15 +1011,15 @@ Public Class YayoiJournalRepository
             strSQL += "DELETE FROM C81_YAYOI "
             strSQL += "WHERE "
             strSQL += " TENKI_KBN = " & PI_TenkiKbn & " AND "
-            strSQL += " DENKU_CD = '" & SqlEscaper.Com06_ForSql(PI_DenkuCd, False) & "' AND "
-            strSQL += " KAISYA_CD = '" & SqlEscaper.Com06_ForSql(PI_KaisyaCd, False) & "' "
+            strSQL += " DENKU_CD = '" & Com06.Com06_ForSql(PI_DenkuCd, False) & "' AND "
+            strSQL += " KAISYA_CD = '" & Com06.Com06_ForSql(PI_KaisyaCd, False) & "' "
 
             ' A delete that removes zero rows is not checked and still returns 0. A vanished row
             ' is reported as -150 only by the Lock_C81_YAYOI call that DeleteOneMst makes first.
             err = m_Com01.RunSql(strSQL, ln)
 
-            If err <> DbDefinitions.Com01Err.Ok Then
-                If err = DbDefinitions.Com01Err.LockErr Then
+            If err <> Com01Def.Com01Err.Ok Then
+                If err = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf &
                                 "(弥生仕訳マスタ　転記種類[" & PI_TenkiKbn & "]　伝区コード[" & PI_DenkuCd & "])"
                 Else

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class LotTraceForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     ''--------------------------------------------------------------------
     ''共通定数定義(FORM)
@@ -28,28 +28,28 @@ Partial Public Class LotTraceForm
             ' It is stored as the enum's integer text, as written on closing. A window closed
             ' while minimized keeps its default size and position. A non-numeric size value makes
             ' CInt throw, which shows the error and aborts the dialog.
-            If IniFileUtil.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strValue) = 0 And strValue <> "" Then
                 If strValue = CStr(FormWindowState.Maximized) Then
                     WindowState = FormWindowState.Maximized
                 ElseIf strValue <> CStr(FormWindowState.Minimized) Then
-                    If IniFileUtil.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strValue) = 0 And strValue <> "" Then
                         Me.Width = CInt(strValue)
                     End If
-                    If IniFileUtil.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strValue) = 0 And strValue <> "" Then
                         Me.Height = CInt(strValue)
                     End If
-                    If IniFileUtil.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strValue) = 0 And strValue <> "" Then
                         Me.Top = CInt(strValue)
                     End If
-                    If IniFileUtil.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strValue) = 0 And strValue <> "" Then
                         Me.Left = CInt(strValue)
                     End If
                 End If
             End If
 
             ' For example, a program ID of X01 and a name of Trace give
-            ' "SeldaFen_ListFmtX01_Trace.xlsx".
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & AppContext.gstrPgID & "_" & AppContext.gstrPgNm & ".xlsx"
+            ' "FkHb_ListFmtX01_Trace.xlsx".
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
             ReadIni()
 
             ' Docking is applied from the back of the z-order forward. So pnlTitle docks first,
@@ -70,25 +70,25 @@ Partial Public Class LotTraceForm
             ' Each rights lookup must succeed before its exe path is built. The first failure
             ' skips every later program and all combo and default setup. Any message it returns is
             ' shown and the dialog is aborted.
-            If AppContext.FK01_GetKengen(C_URI_PGID, AppContext.gstrInpMan, m_nKyokaKbn_Uri, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_URI_PGID, FK01.gstrInpMan, m_nKyokaKbn_Uri, strErrMsg) <> 0 Then
                 Return
             End If
-            IniFileUtil.Com05_PathBuild(AppContext.gstrExeDirNm, C_URI_EXENAME, m_exePath_Uri)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_URI_EXENAME, m_exePath_Uri)
 
-            If AppContext.FK01_GetKengen(C_SIR_PGID, AppContext.gstrInpMan, m_nKyokaKbn_Sir, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_SIR_PGID, FK01.gstrInpMan, m_nKyokaKbn_Sir, strErrMsg) <> 0 Then
                 Return
             End If
-            IniFileUtil.Com05_PathBuild(AppContext.gstrExeDirNm, C_SIR_EXENAME, m_exePath_Sir)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_SIR_EXENAME, m_exePath_Sir)
 
-            If AppContext.FK01_GetKengen(C_NSK_PGID, AppContext.gstrInpMan, m_nKyokaKbn_Nsk, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_NSK_PGID, FK01.gstrInpMan, m_nKyokaKbn_Nsk, strErrMsg) <> 0 Then
                 Return
             End If
-            IniFileUtil.Com05_PathBuild(AppContext.gstrExeDirNm, C_NSK_EXENAME, m_exePath_Nsk)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_NSK_EXENAME, m_exePath_Nsk)
 
-            If AppContext.FK01_GetKengen(C_PRD_PGID, AppContext.gstrInpMan, m_nKyokaKbn_Prd, strErrMsg) <> 0 Then
+            If FK01.FK01_GetKengen(C_PRD_PGID, FK01.gstrInpMan, m_nKyokaKbn_Prd, strErrMsg) <> 0 Then
                 Return
             End If
-            IniFileUtil.Com05_PathBuild(AppContext.gstrExeDirNm, C_PRD_EXENAME, m_exePath_Prd)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_PRD_EXENAME, m_exePath_Prd)
 
             cboDenpyo.Items.Clear()
             ' The blank first entry means no slip-type filter. The other values are the slip-type
@@ -134,11 +134,11 @@ Partial Public Class LotTraceForm
         Try
             ' Only a negative result counts as failure here. Returning then leaves the screen in
             ' its designer state without entering Init mode.
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 Return
             End If
 
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             SubChangeMode(MyMode.Init)
             Return
@@ -156,16 +156,16 @@ Partial Public Class LotTraceForm
     End Sub
 
     Private Sub FRM_LZ15_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         ' The state is stored as its integer so it compares with CStr(FormWindowState.Maximized)
         ' on the next start. When maximized, the saved size is the maximized size, but it is not
         ' restored in that state.
-        IniFileUtil.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        IniFileUtil.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFileUtil.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFileUtil.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileUtil.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         WriteIni()
     End Sub
@@ -173,7 +173,7 @@ Partial Public Class LotTraceForm
     Private Sub FRM_LZ15_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Function keys are ignored while a custom dropdown is open or the form is disabled. The
         ' handlers are called with Nothing for sender and arguments.
-        If Not ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) AndAlso Me.Enabled Then
             Select Case e.KeyCode
                 Case Keys.F1
                     e.Handled = True

@@ -4,7 +4,7 @@ Option Strict On
 Imports Spds = SpdComm
 
 Partial Public Class LotTraceForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
     ' スタイル設定用
@@ -426,7 +426,7 @@ Partial Public Class LotTraceForm
             If e.Column = 9 AndAlso spdMain.ActiveSheet.Cells(e.Row, 2).Text = "A11" Then
 
                 '処理中画面スタート
-                m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
 
                 If m_Joken.Tuiseki = 0 Then
@@ -459,7 +459,7 @@ Partial Public Class LotTraceForm
                 '処理終了
                 spdMain.ActiveSheetIndex = spdMain.Sheets.Count - 1
 
-                AppContext.FK01_FncToTopGamen(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg)
 
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
@@ -472,7 +472,7 @@ Partial Public Class LotTraceForm
             If e.Column = 9 AndAlso spdMain.ActiveSheet.Cells(e.Row, 2).Text = "A10" Then
 
                 '処理中画面スタート
-                m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
 
                 nRtn = GetPrdData(CType(spdMain.ActiveSheet.Cells(e.Row, 0).Text, Integer))
@@ -486,7 +486,7 @@ Partial Public Class LotTraceForm
                 '処理終了
                 spdMain.ActiveSheetIndex = spdMain.Sheets.Count - 1
 
-                AppContext.FK01_FncToTopGamen(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg)
 
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
@@ -514,7 +514,7 @@ Partial Public Class LotTraceForm
                 ' DEN_BNR_CD "1" is purchase, "5" is sales and "7" is stock movement; any other
                 ' value, even empty, is treated as production.
                 Case "1" '仕入
-                    If Not (AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Sir) Or AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Sir)) Then
+                    If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Sir) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Sir)) Then
                         Exit Sub
                     End If
 
@@ -523,7 +523,7 @@ Partial Public Class LotTraceForm
                     exePath = m_exePath_Sir
 
                 Case "5" '売上
-                    If Not (AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Uri) Or AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Uri)) Then
+                    If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Uri) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Uri)) Then
                         Exit Sub
                     End If
 
@@ -532,7 +532,7 @@ Partial Public Class LotTraceForm
                     exePath = m_exePath_Uri
 
                 Case "7" '入出庫
-                    If Not (AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Nsk) Or AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Nsk)) Then
+                    If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Nsk) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Nsk)) Then
                         Exit Sub
                     End If
 
@@ -541,7 +541,7 @@ Partial Public Class LotTraceForm
                     exePath = m_exePath_Nsk
 
                 Case Else '生産
-                    If Not (AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Prd) Or AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Prd)) Then
+                    If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Prd) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Prd)) Then
                         Exit Sub
                     End If
 
@@ -570,7 +570,7 @@ Partial Public Class LotTraceForm
                             sHan_Cd
 
             '重複起動のチェック
-            nRtn = AppContext.FK01_FncCheckHyojiPG(pgID, pId, strErrMsg)
+            nRtn = FK01.FK01_FncCheckHyojiPG(pgID, pId, strErrMsg)
             ' A negative result is an error, and the Finally shows any message that was set.
             If nRtn < 0 Then '異常
                 Exit Sub
@@ -584,7 +584,7 @@ Partial Public Class LotTraceForm
             sRetPgNm = ""
 
             '起動制御管理のチェック
-            nRtn = AppContext.FK01_FncEntry_PGID(pgID, sRetPgID, sRetPgNm, strErrMsg, False)
+            nRtn = FK01.FK01_FncEntry_PGID(pgID, sRetPgID, sRetPgNm, strErrMsg, False)
             ' A positive result means a conflicting program, sRetPgNm, is running on another
             ' terminal.
             If nRtn <> 0 Then

@@ -621,7 +621,7 @@ Partial Public Class LotTraceForm
     ''' <param name="e"></param>
     Private Sub XlsxReport1_Error(sender As Object, e As ReportErrorEventArgs) Handles XlsxReport1.Error
         ' Spread report errors are handed to the shared handler.
-        ReportErrorHandler.Com02_JudgeVBReportError(XlsxReport1, e)
+        Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 #End Region
 
@@ -658,7 +658,7 @@ Partial Public Class LotTraceForm
             '進捗状況表示フォーム表示
 
             'プログレスバーの表示
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ''***** マスタデータ取得関数呼び出し*****************************************
@@ -765,7 +765,7 @@ Partial Public Class LotTraceForm
 
             '******************************************************
             'プログレスバーの終了
-            AppContext.FK01_FncToTopGamen(Me.Handle, strMsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
             ' Set to Nothing so the Finally does not close the form a second time.
             m_frmSyori.Close()
             m_frmSyori = Nothing
@@ -791,7 +791,7 @@ Partial Public Class LotTraceForm
                 If m_frmSyori Is Nothing Then
                 Else
                     'プログレスバーの終了
-                    AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If

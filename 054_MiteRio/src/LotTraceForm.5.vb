@@ -4,7 +4,7 @@ Imports System.Text
 Imports System.Windows.Forms
 
 Partial Public Class LotTraceForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "共通定数"
 
@@ -392,7 +392,7 @@ Partial Public Class LotTraceForm
                 Exit Try
             End If
 
-            m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
 
             m_frmSyori.SetBarValue(1, 0, 0)
 

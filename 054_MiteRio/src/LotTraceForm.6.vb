@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors.Fields
 Imports System.Text
 
 Partial Public Class LotTraceForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     ''' <summary>
@@ -120,7 +120,7 @@ Partial Public Class LotTraceForm
                     .Cell("**条件_その他", 0, 0).Value = Me.m_prtJoken.ToString()
             End Select
 
-            .Cell("**会社", 0, 0).Value = AppContext.gstrKaiCd & " " & AppContext.gstrKaiRyk
+            .Cell("**会社", 0, 0).Value = FK01.gstrKaiCd & " " & FK01.gstrKaiRyk
             .Cell("**エクセル出力時改シート名", 0, 0).Value = PI_ReplaceKaiSheetNm
             ' Resets the block counter so that PrintKeisen starts again at m_Design_StartRow on
             ' the new page.
@@ -488,24 +488,24 @@ Partial Public Class LotTraceForm
 
                             ' The jump is skipped when the user may neither edit nor view the
                             ' target program. The same rule applies to each kind below.
-                            If AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Sir) = False _
-                                And AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Sir) = False Then Exit Try
+                            If FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Sir) = False _
+                                And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Sir) = False Then Exit Try
 
                             wPGID = C_SIR_PGID
                             wPGNM = "仕入入力"
                             wPGPath = m_exePath_Sir
                         Case "5"
 
-                            If AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Uri) = False _
-                                And AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Uri) = False Then Exit Try
+                            If FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Uri) = False _
+                                And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Uri) = False Then Exit Try
 
                             wPGID = C_URI_PGID
                             wPGNM = "売上入力"
                             wPGPath = m_exePath_Uri
                         Case "7"
 
-                            If AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Nsk) = False _
-                                And AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Nsk) = False Then Exit Try
+                            If FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Nsk) = False _
+                                And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Nsk) = False Then Exit Try
 
                             wPGID = C_NSK_PGID
                             wPGNM = "入出庫入力"
@@ -513,8 +513,8 @@ Partial Public Class LotTraceForm
 
                         Case Else
 
-                            If AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_Prd) = False _
-                                And AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_Prd) = False Then Exit Try
+                            If FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Prd) = False _
+                                And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Prd) = False Then Exit Try
 
                             wPGID = C_PRD_PGID
                             wPGNM = "生産入力"
@@ -526,11 +526,11 @@ Partial Public Class LotTraceForm
                     Me.Cursor = Cursors.WaitCursor
 
                     '遷移先プログラム起動（常に新規）
-                    wArg = AppContext.gstrKaiCd & " " & AppContext.gstrInpMan & " " & AppContext.gstrTanmatu & " " & AppContext.gstrTanmatuName & " " & "0" & " 即時修正" & " " & wtagSeq
+                    wArg = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " " & "0" & " 即時修正" & " " & wtagSeq
 
                     '起動処理
 
-                    rtn = AppContext.FK01_FncCheckHyojiPG(wPGID, Hd, wMsg)
+                    rtn = FK01.FK01_FncCheckHyojiPG(wPGID, Hd, wMsg)
                     ' A negative result aborts. 15 means the target is already shown on this
                     ' terminal.
                     If rtn < 0 Then Exit Try
@@ -545,7 +545,7 @@ Partial Public Class LotTraceForm
 
                         ' A positive result means another terminal runs a conflicting program
                         ' named in wKinoName. A negative result keeps the message set by the call.
-                        rtn = AppContext.FK01_FncEntry_PGID(wPGID, wEName, wKinoName, wMsg, False)
+                        rtn = FK01.FK01_FncEntry_PGID(wPGID, wEName, wKinoName, wMsg, False)
                         If rtn <> 0 Then
                             If rtn > 0 Then wMsg = "他の端末で 『" & wKinoName & "』 が起動されているため、" & vbCrLf & "この端末で 『" & wPGNM & "』 を起動することはできません。"
                             Exit Try

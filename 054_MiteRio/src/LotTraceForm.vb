@@ -9,7 +9,7 @@ Imports VBReport.Document
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class LotTraceForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -80,13 +80,13 @@ Partial Public Class LotTraceForm
     ''' Each program ID is paired with the executable below it; keep each pair in step when editing.
     ''' </summary>
     Private Const C_URI_PGID As String = "D11"
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
     Private Const C_SIR_PGID As String = "D31"
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
     Private Const C_NSK_PGID As String = "D41"
-    Private Const C_NSK_EXENAME As String = "SeldaFen_D41.exe"
+    Private Const C_NSK_EXENAME As String = "FkHb_D41.exe"
     Private Const C_PRD_PGID As String = "D61"
-    Private Const C_PRD_EXENAME As String = "SeldaFen_D61.exe"
+    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"
 
     'シート名
     Private Const C_XLS_SHEET_NM As String = "トレーサビリティ"
@@ -109,7 +109,7 @@ Partial Public Class LotTraceForm
 
     '#02031 帳票印刷不具合(Excel分離するよう修正)
     '\で始めること
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"
     ''' <summary>
     ''' Must name a macro inside the workbook named by C_XLS_CONVERT_FILENM; change the two
     ''' together.

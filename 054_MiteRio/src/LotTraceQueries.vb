@@ -48,7 +48,7 @@ Module LotTraceQueries
         ' ordered by line.
         Dim strSQL As New System.Text.StringBuilder
         Dim intRtn As Integer
-        Dim udtRet As CommonDefs.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Const WIN_NM As String = ""
 
         FncGetSqlPrdMeisai = -255
@@ -105,12 +105,12 @@ Module LotTraceQueries
             udtRet = gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "")
 
             Select Case udtRet
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
-                Case CommonDefs.Com01Err.Err
+                Case Com01Def.Com01Err.Err
                     PO_ErrMsg = "生産明細のデータ取得に失敗しました"
                     Exit Function
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象のﾃﾞｰﾀはありません"
                     FncGetSqlPrdMeisai = 15
             End Select
@@ -146,7 +146,7 @@ Module LotTraceQueries
     Public Function FncGetSqlTraceF(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As New System.Text.StringBuilder
         Dim intRtn As Integer
-        Dim udtRet As CommonDefs.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Const WIN_NM As String = ""
 
         FncGetSqlTraceF = -255
@@ -328,7 +328,7 @@ Module LotTraceQueries
                 If .LotRenban = 0 Then
                     ' In YUSI mode the slip date is compared, otherwise the in/out date. Only the
                     ' start date is applied here; the end date is applied in the outer query.
-                    If gunyZAIKO_KJN = CommonDefs.enmZaikoKhn.YUSI Then
+                    If gunyZAIKO_KJN = Com01Def.enmZaikoKhn.YUSI Then
                         If .KikanFr <> "" Then
                             strSQL.AppendLine("R31.DEN_YMD >= '" & SqlEsc(.KikanFr) & "' AND ")
                         End If
@@ -405,14 +405,14 @@ Module LotTraceQueries
             udtRet = gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "")
 
             Select Case udtRet
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象のﾃﾞｰﾀはありません"
                     ' No rows returns 15, which callers can tell apart from the negative error
                     ' value.
                     Return 15
-                Case CommonDefs.Com01Err.Err
+                Case Com01Def.Com01Err.Err
                     PO_ErrMsg = "ﾄﾚｰｽﾌｫﾜｰﾄﾞﾃﾞｰﾀの取得に失敗しました"
                     Exit Function
             End Select
@@ -449,7 +449,7 @@ Module LotTraceQueries
         ' the sale slip instead of the purchase slip.
         Dim strSQL As New System.Text.StringBuilder
         Dim intRtn As Integer
-        Dim udtRet As CommonDefs.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Const WIN_NM As String = ""
 
         FncGetSqlTraceB = -255
@@ -623,7 +623,7 @@ Module LotTraceQueries
 
                 '処理種類（有姿；伝票日付　在庫；入出庫日付）：各伝票にて置き換える
                 If .LotRenban = 0 Then
-                    If gunyZAIKO_KJN = CommonDefs.enmZaikoKhn.YUSI Then
+                    If gunyZAIKO_KJN = Com01Def.enmZaikoKhn.YUSI Then
                         If .KikanFr <> "" Then
                             strSQL.AppendLine("R31.DEN_YMD >= '" & SqlEsc(.KikanFr) & "' AND ")
                         End If
@@ -713,12 +713,12 @@ Module LotTraceQueries
             udtRet = gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "")
 
             Select Case udtRet
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象のﾃﾞｰﾀはありません"
                     Return 15
-                Case CommonDefs.Com01Err.Err
+                Case Com01Def.Com01Err.Err
                     PO_ErrMsg = "ﾄﾚｰｽﾊﾞｯｸﾃﾞｰﾀの取得に失敗しました"
                     Exit Function
             End Select
@@ -845,7 +845,7 @@ Module LotTraceQueries
         ' into the finished lots made from it. m_dtUri must already exist with the columns set by
         ' FncGetSqlTraceFE.
         Dim strSql As New System.Text.StringBuilder
-        Dim udtRet As CommonDefs.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim intRtn As Integer
         Dim intRtnK As Integer
@@ -908,12 +908,12 @@ Module LotTraceQueries
             udtRet = gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
 
             Select Case udtRet
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象のﾃﾞｰﾀはありません"
                     Return 15
-                Case CommonDefs.Com01Err.Err
+                Case Com01Def.Com01Err.Err
                     PO_ErrMsg = "ﾄﾚｰｽﾌｫﾜｰﾄﾞ(最終売上)ﾃﾞｰﾀの取得に失敗しました"
                     Exit Function
             End Select
@@ -997,7 +997,7 @@ Module LotTraceQueries
 
         ' Lists the lot movements whose trimmed lot number equals PI_LOT_No, optionally narrowed
         ' to one serial, newest intake first.
-        Dim udtRet As CommonDefs.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Const WIN_NM As String = ""
         Const MODULE_NM As String = ""
         Dim strSQLE As New System.Text.StringBuilder
@@ -1096,8 +1096,8 @@ Module LotTraceQueries
             udtRet = gcnnMain.ExecuteAdapter(strSQLE.ToString, ds, "")
 
             Select Case udtRet
-                Case CommonDefs.Com01Err.Ok
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
                     Return 15
                 Case Else
                     PO_ErrMsg = "データの読み込みに失敗しました"
@@ -1158,7 +1158,7 @@ Module LotTraceQueries
         ' building the tree.
         Dim strSQL As New System.Text.StringBuilder
         Dim intRtn As Integer
-        Dim udtRet As CommonDefs.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Const WIN_NM As String = ""
 
         FncGetSqlTraceTree = -255
@@ -1227,12 +1227,12 @@ Module LotTraceQueries
             udtRet = gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "")
 
             Select Case udtRet
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
                 ' No rows is not an error here; the function goes on to return 0 as it does for
                 ' found rows.
-                Case CommonDefs.Com01Err.Inv
-                Case CommonDefs.Com01Err.Err
+                Case Com01Def.Com01Err.Inv
+                Case Com01Def.Com01Err.Err
                     PO_ErrMsg = "トレースツリーのデータ取得に失敗しました"
                     Exit Function
             End Select
@@ -1261,7 +1261,7 @@ Module LotTraceQueries
         ' Collects the lot numbers and serials listed as sources of a finished lot, in the order
         ' stored in ORG_LOT_RENBAN.
         Dim strSQL As New System.Text.StringBuilder
-        Dim udtRet As CommonDefs.Com01Err
+        Dim udtRet As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim strLot As String = ""
         Dim strTmp As String = ""
@@ -1283,13 +1283,13 @@ Module LotTraceQueries
             udtRet = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
 
             Select Case udtRet
-                Case CommonDefs.Com01Err.Err
+                Case Com01Def.Com01Err.Err
                     PO_ErrMsg = "元LOT連番の取得に失敗しました"
                     Exit Function
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                 ' If the lot has no R33 row, the output lists are left as they were and the
                 ' function still returns 0. Otherwise only the first row's ORG_LOT_RENBAN is read.
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '元となるLOT連番の取得成功
                     strLot = ds.Tables(0).Rows(0)("ORG_LOT_RENBAN")
                     '元となるLOT連番を格納できる文字列に成形
@@ -1318,11 +1318,11 @@ Module LotTraceQueries
                         udtRet = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
 
                         Select Case udtRet
-                            Case CommonDefs.Com01Err.Err
+                            Case Com01Def.Com01Err.Err
                                 PO_ErrMsg = "元LOT連番の取得に失敗しました"
                                 Exit Function
-                            Case CommonDefs.Com01Err.Inv
-                            Case CommonDefs.Com01Err.Ok
+                            Case Com01Def.Com01Err.Inv
+                            Case Com01Def.Com01Err.Ok
                                 ' Only the first row is read. A serial with no R33 row (Inv) is
                                 ' skipped without a message, so the lists can be shorter than the
                                 ' parsed serial list. Entries are appended and the lists are not

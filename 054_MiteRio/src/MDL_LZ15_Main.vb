@@ -92,7 +92,7 @@ Module MDL_LZ15_Main
     End Structure
 
     '新規表示フォーム
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     ''' <summary>
     ''' The mutex name is the exe's folder path plus its file name with every backslash removed, so
@@ -135,15 +135,15 @@ Module MDL_LZ15_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 '共通処理の初期処理
-                AppContext.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' On a non-zero result, Exit Sub still runs Finally. Finally shows any message
                 ' left in strMsg and releases the mutex, but FK01_Finalize is skipped.
-                If AppContext.FK01_Initialize(True, strMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strMsg) <> 0 Then
                     Exit Sub
                 End If
 
                 '操作ログ出力　起動
-                AppContext.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 '開始画面表示
                 Using frmMenu As LotTraceForm = New LotTraceForm
@@ -155,7 +155,7 @@ Module MDL_LZ15_Main
                 End Using
 
                 '共通処理の終了処理
-                AppContext.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

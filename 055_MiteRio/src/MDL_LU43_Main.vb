@@ -39,7 +39,7 @@ Module MDL_LU43_Main
     '****************************************************************************************
     Private m_mutex As System.Threading.Mutex
     Public m_Joken As SalesSummaryReport.Joken = Nothing
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     '*******************************************************************************
     '*                      M A I N
@@ -89,19 +89,19 @@ Module MDL_LU43_Main
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                SystemUtility.gstrPgID = MDL_LU43_Main.C_PG_ID
+                FK01.gstrPgID = MDL_LU43_Main.C_PG_ID
 
                 '-------------------------------------------------------------------------------
                 '　ファンクション01(初期処理)呼出し
                 '-------------------------------------------------------------------------------
-                If SystemUtility.FK01_Initialize(True, W_ErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, W_ErrMsg) <> 0 Then
                     ' Finally still runs here: it shows any message FK01_Initialize put in
                     ' W_ErrMsg and releases the mutex. FK01_Finalize is skipped.
                     Exit Sub
                 End If
 
                 '// 操作ログ
-                SystemUtility.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 '-------------------------------------------------------------------------------
                 '　メイン画面呼出処理
@@ -119,7 +119,7 @@ Module MDL_LU43_Main
                 '------------------------------------------------------------------------------
                 '   ファンクション02(終了)呼出し
                 '------------------------------------------------------------------------------
-                SystemUtility.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
         Catch ex As System.Exception

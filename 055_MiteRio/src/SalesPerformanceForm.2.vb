@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.CalcEngine
 
 Partial Public Class SalesPerformanceForm
-    Inherits ReportBaseForm
+    Inherits FRM_COM01_001
 
 #Region "フィールド"
 #End Region
@@ -19,7 +19,7 @@ Partial Public Class SalesPerformanceForm
         '売上実績表Et
         '============================
         Dim strMsgw As String = ""
-        Dim typHanbInfoNw As SystemUtility.gtypHanbInfo = New SystemUtility.gtypHanbInfo
+        Dim typHanbInfoNw As FK01.gtypHanbInfo = New FK01.gtypHanbInfo
         Dim strKessanKiNo As String = ""
         Dim strTmp As String = ""
         Dim strWindowState As String = ""
@@ -35,7 +35,7 @@ Partial Public Class SalesPerformanceForm
 
 
             'ウィンドウ状態復元
-            If FileUtility.Com05_IniGet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "WindowState", strWindowState) = 0 And strWindowState <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWindowState) = 0 And strWindowState <> "" Then
                 ' The INI text is compared with the enum by implicit conversion; text that does
                 ' not convert to a number throws here and is reported by the Catch below.
                 If strWindowState = FormWindowState.Maximized Then
@@ -45,16 +45,16 @@ Partial Public Class SalesPerformanceForm
                     ' Each bound is applied only when its read returns 0 and the value is not
                     ' empty; otherwise the designer value stays. strWindowState is reused as the
                     ' buffer for every key.
-                    If FileUtility.Com05_IniGet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWindowState) = 0 And strWindowState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWindowState) = 0 And strWindowState <> "" Then
                         Me.Width = strWindowState
                     End If
-                    If FileUtility.Com05_IniGet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWindowState) = 0 And strWindowState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWindowState) = 0 And strWindowState <> "" Then
                         Me.Height = strWindowState
                     End If
-                    If FileUtility.Com05_IniGet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWindowState) = 0 And strWindowState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWindowState) = 0 And strWindowState <> "" Then
                         Me.Top = strWindowState
                     End If
-                    If FileUtility.Com05_IniGet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWindowState) = 0 And strWindowState <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWindowState) = 0 And strWindowState <> "" Then
                         Me.Left = strWindowState
                     End If
                 End If
@@ -62,7 +62,7 @@ Partial Public Class SalesPerformanceForm
             End If
 
             '帳票テンプレートファイル名のセット
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & SystemUtility.gstrPgID & "_" & SystemUtility.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             'スプレッドの初期設定（列・行等の項目位置）
             If Me.SetSpdDefine() <> 0 Then
@@ -86,19 +86,19 @@ Partial Public Class SalesPerformanceForm
 
             '帳票期間
             txtKikanFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-            txtKikanTo.Text = DateFormatter.Com06_99toDD(txtKikanFr.Text.Substring(0, 6) & "99")
+            txtKikanTo.Text = Com06.Com06_99toDD(txtKikanFr.Text.Substring(0, 6) & "99")
 
             typHanbInfoNw.Initialize()
-            SystemUtility.FK01_CalcKessanYmd(Trim(txtKikanFr.Text), strKessanKiNo)
+            FK01.FK01_CalcKessanYmd(Trim(txtKikanFr.Text), strKessanKiNo)
             ' The second period comes from the FK01 lookup only when it returns 0 and leaves no
             ' message; otherwise it falls back to the same month as the first period.
-            If SystemUtility.FK01_GetHanbInfo(strKessanKiNo, typHanbInfoNw, strTmp) = 0 And strTmp = "" Then
+            If FK01.FK01_GetHanbInfo(strKessanKiNo, typHanbInfoNw, strTmp) = 0 And strTmp = "" Then
                 txtKikanFr2.Text = typHanbInfoNw.FROM_YMD
                 txtKikanTo2.Text = typHanbInfoNw.TO_YMD
 
             Else
                 txtKikanFr2.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-                txtKikanTo2.Text = DateFormatter.Com06_99toDD(txtKikanFr2.Text.Substring(0, 6) & "99")
+                txtKikanTo2.Text = Com06.Com06_99toDD(txtKikanFr2.Text.Substring(0, 6) & "99")
 
             End If
 
@@ -111,12 +111,12 @@ Partial Public Class SalesPerformanceForm
                 ' The empty first entry with SelectedIndex 0 means no product group is chosen by
                 ' default. Groups 1 to 6 carry values "1" to "6".
                 .AddList("", "")
-                .AddList(SystemUtility.gstrHIN_BNR1, "1")
-                .AddList(SystemUtility.gstrHIN_BNR2, "2")
-                .AddList(SystemUtility.gstrHIN_BNR3, "3")
-                .AddList(SystemUtility.gstrHIN_BNR4, "4")
-                .AddList(SystemUtility.gstrHIN_BNR5, "5")
-                .AddList(SystemUtility.gstrHIN_BNR6, "6")
+                .AddList(FK01.gstrHIN_BNR1, "1")
+                .AddList(FK01.gstrHIN_BNR2, "2")
+                .AddList(FK01.gstrHIN_BNR3, "3")
+                .AddList(FK01.gstrHIN_BNR4, "4")
+                .AddList(FK01.gstrHIN_BNR5, "5")
+                .AddList(FK01.gstrHIN_BNR6, "6")
                 .SelectedIndex = 0
             End With
 
@@ -183,7 +183,7 @@ Partial Public Class SalesPerformanceForm
         Try
 
             'アクティブプログラム情報更新
-            intRet = SystemUtility.FK01_UpdateActivePG(SystemUtility.gstrPgID, Me.Handle, strMsgw)
+            intRet = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsgw)
             ' A negative result leaves without changing the mode; a message is shown only if
             ' FK01_UpdateActivePG filled strMsgw.
             If intRet < 0 Then Exit Sub
@@ -218,14 +218,14 @@ Partial Public Class SalesPerformanceForm
 #Region "フォーム終了処理"
 
     Private Sub FRM_LU43_001_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        SystemUtility.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         'ウィンドウ状態保存
-        FileUtility.Com05_IniSet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-        FileUtility.Com05_IniSet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        FileUtility.Com05_IniSet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        FileUtility.Com05_IniSet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        FileUtility.Com05_IniSet(SystemUtility.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         WriteIni()
 

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class SalesPerformanceForm
-    Inherits ReportBaseForm
+    Inherits FRM_COM01_001
 
     '-----------------------------------------------------------------------------------------
     '機能：スプレッドの見出し等の設定を行う
@@ -58,9 +58,9 @@ Partial Public Class SalesPerformanceForm
             '明細部 表示設定
             '---------------------------------------------------
             '売上
-            spd1_Sheet1.ColumnHeader.Columns(1).BackColor = SystemUtility.gcolorLightBlue
+            spd1_Sheet1.ColumnHeader.Columns(1).BackColor = FK01.gcolorLightBlue
             '前期
-            spd1_Sheet1.ColumnHeader.Columns(6, 9).BackColor = SystemUtility.gcolorLightBlue
+            spd1_Sheet1.ColumnHeader.Columns(6, 9).BackColor = FK01.gcolorLightBlue
 
             intRetCd = RTN_OK
 
@@ -148,7 +148,7 @@ Partial Public Class SalesPerformanceForm
             '----------------------
             '進捗表示
             '----------------------
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             '----------------------
@@ -555,8 +555,8 @@ Partial Public Class SalesPerformanceForm
                     ' The last pair of rows on every sheet is colored as the total, whatever it
                     ' contains.
                     With .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1)
-                        .BackColor = SystemUtility.gcolorGokeiBack
-                        .ForeColor = SystemUtility.gcolorGokeiFore
+                        .BackColor = FK01.gcolorGokeiBack
+                        .ForeColor = FK01.gcolorGokeiFore
                     End With
                 End With
             Next
@@ -566,8 +566,8 @@ Partial Public Class SalesPerformanceForm
                 With SpreadView.Sheets(SpreadView.Sheets.Count - 1)
                     '枚数行数分数量行と金額行の4行を下部固定にする
                     .FrozenTrailingRowCount = 4
-                    .Cells(.RowCount - 4, 0, .RowCount - 1, .ColumnCount - 1).BackColor = SystemUtility.gcolorGokeiBack
-                    .Cells(.RowCount - 4, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = SystemUtility.gcolorGokeiFore
+                    .Cells(.RowCount - 4, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                    .Cells(.RowCount - 4, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                 End With
             End If
 

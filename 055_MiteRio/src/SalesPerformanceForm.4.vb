@@ -8,7 +8,7 @@ Imports GrapeCity.Win.Editors
 
 
 Partial Public Class SalesPerformanceForm
-    Inherits ReportBaseForm
+    Inherits FRM_COM01_001
 
     '================================================================================
     '  罫線描画関数
@@ -213,11 +213,11 @@ Partial Public Class SalesPerformanceForm
             Dim strPrintNm As String = ""
             Dim blnTmp As Boolean = False
             Dim strDefPrtNm As String = ""
-            FileUtility.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrintNm)
+            Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrintNm)
             Dim strTmp As String = ""
             ' Returns "" when the last-used printer from the ini file is unusable, and puts a
             ' fallback name in strDefPrtNm.
-            strTmp = PrinterUtility.Com02_CheckWanPrinter(strPrintNm, strDefPrtNm, blnTmp)
+            strTmp = Com02.Com02_CheckWanPrinter(strPrintNm, strDefPrtNm, blnTmp)
             If strTmp = "" Then
                 strTmp = strDefPrtNm
                 ' With preview on, processing continues even with no printer name, so the preview
@@ -364,7 +364,7 @@ Partial Public Class SalesPerformanceForm
                 Exit Try
             End If
 
-            m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
             ' On failure the progress form is not closed here. The caller's Finally closes it
             ' through m_frmSyori.

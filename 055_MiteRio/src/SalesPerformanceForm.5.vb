@@ -1,6 +1,6 @@
 Imports AdvanceSoftware.VBReport
 Partial Public Class SalesPerformanceForm
-    Inherits ReportBaseForm
+    Inherits FRM_COM01_001
 
     ''//----------------------------------------------------------------------------
     ''// 共通　定数
@@ -198,7 +198,7 @@ Partial Public Class SalesPerformanceForm
             ' The ratio is rounded to 3 decimal places with the Down mode before scaling, so the
             ' percentage keeps one decimal place. Example: sales 3 and cost 2 give 1/3 = 0.3333…,
             ' which becomes 0.333 and then 33.3.
-            rtn = CDec(COM07_RoundDecimal(((PI_Kin - PI_Genka) / PI_Kin), 3, RoundingUtil.Com07_RoundKbn.Down, False)) * 100
+            rtn = CDec(COM07_RoundDecimal(((PI_Kin - PI_Genka) / PI_Kin), 3, Com07.Com07_RoundKbn.Down, False)) * 100
         End If
 
         Return rtn

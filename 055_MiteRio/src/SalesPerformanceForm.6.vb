@@ -8,7 +8,7 @@ Imports GrapeCity.Framework.Common
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class SalesPerformanceForm
-    Inherits ReportBaseForm
+    Inherits FRM_COM01_001
 
 #Region "列挙体宣言"
     ''' <summary>

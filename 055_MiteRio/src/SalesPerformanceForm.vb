@@ -75,7 +75,7 @@ Partial Public Class SalesPerformanceForm
     Private Const C_DSN_PAGEROW_2 As Integer = 50
 
     'ファイル名
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"
     'マクロ名
     Public Const C_XLS_CONVERT_MACRONM As String = "gSubConvert_FromVBReport"
 #End Region

@@ -16,11 +16,11 @@ Partial Module DepositJournalLoader
 
 #End Region
 
-    Private Function ReadWkData_Uri_4_Gokei(ByRef PI_frmSyori As ProgressForm, _
+    Private Function ReadWkData_Uri_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, _
                                             ByVal PI_IsAkaTenki As Boolean, _
                                             ByRef PO_ErrMsg As String) As Integer
 
-        Dim eExecRet As CommonDefinitions.Com01Err
+        Dim eExecRet As Com01Def.Com01Err
         Dim l_RS As DataSet = Nothing
         Dim strSQL As String
 
@@ -52,7 +52,7 @@ Partial Module DepositJournalLoader
 
             strSQL = strSQL & " ("
             strSQL = strSQL & "SELECT "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_BUGYO_BMN, "
             Else
                 ' Without per-department journals, every row gets four spaces that trim to "". All
@@ -114,7 +114,7 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & " INNER JOIN C83_BUGYO AS BSM ON "
             strSQL = strSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled so they stay inside the SQL literal.
-            strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   BSM.TENKI_KBN = " & 4 & ") "
             strSQL = strSQL & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             strSQL = strSQL & "  (SW.KAZEI_CD = M01H.KAZEI ) "
@@ -131,7 +131,7 @@ Partial Module DepositJournalLoader
             ' These columns must match the non-summed select list. ZEIRIT_KBN is grouped on its
             ' raw value but selected through ISNULL, so a null and a 0 land in separate groups
             ' that both show 0.
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_BUGYO_BMN, "
             End If
             strSQL = strSQL & " SW.DENKU_CD, "
@@ -167,7 +167,7 @@ Partial Module DepositJournalLoader
             ' Rows must arrive sorted by department first. The loop opens a new group whenever the
             ' department differs from the previous row, so any other order would split one
             ' department into several groups.
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " WK.M28_BUGYO_BMN, WK.KARI_KMK, WK.DENKU_CD "
             Else
                 strSQL = strSQL & " WK.KARI_KMK, WK.DENKU_CD "
@@ -175,11 +175,11 @@ Partial Module DepositJournalLoader
 
 
             l_RS = New DataSet
-            eExecRet = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, l_RS, "")
+            eExecRet = FK01.gcnnMain.ExecuteAdapter(strSQL, l_RS, "")
             ' An Inv result returns 15 with no message. Any other failure leaves the return at
             ' -255 with a message.
             If eExecRet <> 0 Then
-                If eExecRet = CommonDefinitions.Com01Err.Inv Then
+                If eExecRet = Com01Def.Com01Err.Inv Then
                     Return 15
                 End If
                 PO_ErrMsg = "奉行仕訳ワーク(売上)の読み込みに失敗しました。"
@@ -220,7 +220,7 @@ Partial Module DepositJournalLoader
                         If g_nSyutuKjn = 0 Then
                             stBreakKey.DEN_YMD = VoucherDateTo.Trim
                         Else
-                            stBreakKey.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)
+                            stBreakKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                         End If
                         stBreakKey.TORISK_CD = ""
                         stBreakKey.TORISK_RM = ""
@@ -276,7 +276,7 @@ Partial Module DepositJournalLoader
                         .KARI_KMK = CStr(drRow.Item("KARI_KMK")).Trim
 
                         .KARI_HJO = ""
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
 
                             If CInt(drRow.Item("C83_KARI_BMN_FL")) = 1 Then
                                 .KARI_BMN = stBreakKey.BUKA_BUGYO_BMN
@@ -299,7 +299,7 @@ Partial Module DepositJournalLoader
 
                         .KASI_KMK = CStr(drRow.Item("KASI_KMK")).Trim
                         .KASI_HJO = ""
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
 
                             If CInt(drRow.Item("C83_KASI_BMN_FL")) = 1 Then
                                 .KASI_BMN = stBreakKey.BUKA_BUGYO_BMN
@@ -314,7 +314,7 @@ Partial Module DepositJournalLoader
                         ' 貸方金額、貸方税額の共通計算
                         .KASI_ZEIKEISAN = GetKasiZeiKeisan(g_nUriTenkiKbn, _
                                                            stBreakKey.TAX_PROC_FL, _
-                                                           CType(CInt(drRow.Item("ZEIDEN_FL")), AppDefs.genmZeidenFl), _
+                                                           CType(CInt(drRow.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), _
                                                            bIsGyakuSiwake)
 
                         ' KASI_ZEIKBN is copied untrimmed. The tax kind and rate are filled only
@@ -341,7 +341,7 @@ Partial Module DepositJournalLoader
                             If g_nSyutuKjn = 0 Then
                                 .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(drRow.Item("DENKU_RM")).Trim
                             Else
-                                .TEKIYOU = Right(DateConverter.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(drRow.Item("DENKU_RM")).Trim
+                                .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(drRow.Item("DENKU_RM")).Trim
                             End If
                         End If
 

@@ -21,12 +21,12 @@ Partial Module DepositJournalLoader
 	'戻値：0     :    正常終了
 	'     0以外 :    エラー発生、中断メッセージ表示
 	'================================================================================
-	Private Function ReadWkData_Nyk_1_Denpyo(ByRef PI_frmSyori As ProgressForm, _
+	Private Function ReadWkData_Nyk_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001, _
 											 ByVal PI_IsAkaTenki As Boolean, _
 											 ByRef PO_ErrMsg As String) As Integer
 		
 		Dim bRtn As Integer = -255
-		Dim enmErr As CommonDefinitions.Com01Err
+		Dim enmErr As Com01Def.Com01Err
 		Dim strSQL As String
 		Dim ADR As System.Data.DataSet = Nothing
 		Dim DataCnt As Integer
@@ -88,7 +88,7 @@ Partial Module DepositJournalLoader
 			strSQL = strSQL & " WF23_SIWAKE_NYK AS SW "
 			strSQL = strSQL & " INNER JOIN C83_BUGYO AS BSM ON "
 			strSQL = strSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
-			strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+			strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
 			strSQL = strSQL & "   BSM.TENKI_KBN = " & 1 & ") "
 			strSQL = strSQL & "WHERE "
 			' Red reversal reads only rows with DATA_KBN not 0. Normal creation reads only
@@ -135,12 +135,12 @@ Partial Module DepositJournalLoader
 			
 			'SQL実行
 			ADR = New System.Data.DataSet
-			enmErr = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, ADR, "")
+			enmErr = FK01.gcnnMain.ExecuteAdapter(strSQL, ADR, "")
 
 			' An Inv result returns 15 with no message. Any other failure keeps -255 and sets the
 			' message.
 			If enmErr <> 0 Then
-				If enmErr = CommonDefinitions.Com01Err.Inv Then
+				If enmErr = Com01Def.Com01Err.Inv Then
 					bRtn = 15
 					Exit Try
 				Else
@@ -179,7 +179,7 @@ Partial Module DepositJournalLoader
 					'今回の伝票
 					With udtGrpInfo
 						.DATA_NO = CInt(DR("DATA_NO"))
-						.DEN_NO = CStr(DR("DEN_NO")).PadLeft(AppGlobals.gunyBUGYO_I_KETA_DEN_NO)
+						.DEN_NO = CStr(DR("DEN_NO")).PadLeft(FK01.gunyBUGYO_I_KETA_DEN_NO)
 						.DEN_YMD = CStr(DR("DEN_YMD")).Trim
 						.TEKI_NM1 = CStr(DR("TEKI_NM1")).Trim
 						.TEKI_NM2 = CStr(DR("TEKI_NM2")).Trim
@@ -250,9 +250,9 @@ Partial Module DepositJournalLoader
 					.KARI_ZEISYUBETSU = ""
 					.KARI_ZEIRIT = ""
 					Select Case CInt(DR("C83_KARI_TORISK_KBN"))
-						Case AppDefs.genmBubyoIToriskKbn.Toksk
+						Case FKDef.genmBubyoIToriskKbn.Toksk
 							.KARI_TORISK = udtGrpInfo.TOKSK_BUGYO_TORISK
-						Case AppDefs.genmBubyoIToriskKbn.Sirsk
+						Case FKDef.genmBubyoIToriskKbn.Sirsk
 							.KARI_TORISK = CStr(DR("M42_BUGYO_TORISK")).Trim
 						Case Else
 							.KARI_TORISK = ""
@@ -277,7 +277,7 @@ Partial Module DepositJournalLoader
 					' The credit side takes only the customer partner. Every other kind leaves it
 					' blank.
 					Select Case CInt(DR("C83_KASI_TORISK_KBN"))
-						Case AppDefs.genmBubyoIToriskKbn.Toksk
+						Case FKDef.genmBubyoIToriskKbn.Toksk
 							.KASI_TORISK = udtGrpInfo.TOKSK_BUGYO_TORISK
 						Case Else
 							.KASI_TORISK = ""

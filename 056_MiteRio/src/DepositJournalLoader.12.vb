@@ -26,13 +26,13 @@ Partial Module DepositJournalLoader
     '*  備考      :   
     '********************************************************************************
     Private Function ReadWkData_Nyk_2_DayGrp( _
-                ByRef PI_frmSyori As ProgressForm, _
+                ByRef PI_frmSyori As FRM_COM09_001, _
                 ByVal PI_IsAkaTenki As Boolean, _
                 ByRef PO_ErrMsg As String) As Integer
 
         ' -255 is kept on an exception or a general read failure.
         Dim w_Ret As Integer = -255
-        Dim w_Err As CommonDefinitions.Com01Err
+        Dim w_Err As Com01Def.Com01Err
 
         Dim w_strSQL As String
         Dim w_Ds As DataSet = Nothing
@@ -57,7 +57,7 @@ Partial Module DepositJournalLoader
             w_strSQL = w_strSQL & " ("
             w_strSQL = w_strSQL & "SELECT "
             w_strSQL = w_strSQL & " SW.DEN_YMD, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 w_strSQL = w_strSQL & " SW.M28_BUGYO_BMN, "
             Else
                 ' The column is kept as blanks so the row loop can still read M28_BUGYO_BMN. It is
@@ -98,7 +98,7 @@ Partial Module DepositJournalLoader
             w_strSQL = w_strSQL & " INNER JOIN C83_BUGYO AS BSM ON "
             w_strSQL = w_strSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes are doubled so the company code stays inside the SQL string literal.
-            w_strSQL = w_strSQL & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            w_strSQL = w_strSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             w_strSQL = w_strSQL & "   BSM.TENKI_KBN = " & CStr(2) & ") "
             w_strSQL = w_strSQL & "WHERE "
             If PI_IsAkaTenki = True Then
@@ -108,7 +108,7 @@ Partial Module DepositJournalLoader
             End If
             w_strSQL = w_strSQL & "GROUP BY "
             w_strSQL = w_strSQL & " SW.DEN_YMD, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 w_strSQL = w_strSQL & " SW.M28_BUGYO_BMN, "
             End If
             w_strSQL = w_strSQL & " SW.DENKU_CD, "
@@ -134,7 +134,7 @@ Partial Module DepositJournalLoader
             ' Negation for red entries does not change this test.
             w_strSQL = w_strSQL & " NOT (WK.KIN = 0 AND WK.ZEIOFF = 0 AND WK.ZEI = 0) "
             w_strSQL = w_strSQL & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 w_strSQL = w_strSQL & " WK.DEN_YMD, WK.M28_BUGYO_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 w_strSQL = w_strSQL & " WK.DEN_YMD, WK.KASI_KMK, WK.DENKU_CD "
@@ -142,11 +142,11 @@ Partial Module DepositJournalLoader
 
             '検索実行
             w_Ds = New DataSet
-            w_Err = AppGlobals.gcnnMain.ExecuteAdapter(w_strSQL, w_Ds, "")
+            w_Err = FK01.gcnnMain.ExecuteAdapter(w_strSQL, w_Ds, "")
             ' Com01Err.Inv returns 15 with no message. Any other failure keeps -255 and sets a
             ' message. GoTo out of Try still runs Finally.
             If w_Err <> 0 Then
-                If w_Err = CommonDefinitions.Com01Err.Inv Then
+                If w_Err = Com01Def.Com01Err.Inv Then
                     w_Ret = 15
                     GoTo PROC_EXIT
                 Else
@@ -244,7 +244,7 @@ Partial Module DepositJournalLoader
                             .KARI_HJO = ""
                         End If
                         '奉行部課部内(借方)
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             If CInt(w_Row.Item("C83_KARI_BMN_FL")) = 1 Then
                                 .KARI_BMN = w_Grp.BUKA_BUGYO_BMN
                             Else
@@ -288,7 +288,7 @@ Partial Module DepositJournalLoader
                             .KASI_HJO = ""
                         End If
                         '奉行部課部内(貸方)
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             If CInt(w_Row.Item("C83_KASI_BMN_FL")) = 1 Then
                                 .KASI_BMN = w_Grp.BUKA_BUGYO_BMN
                             Else
@@ -317,7 +317,7 @@ Partial Module DepositJournalLoader
                         ' When the master gives no description, it becomes the slash-formatted
                         ' date, a space, and the slip type name.
                         If .TEKIYOU = "" Then
-                            .TEKIYOU = DateConverter.ToYMDFormat(w_Grp.DEN_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & Space(1) &
+                            .TEKIYOU = Com06.ToYMDFormat(w_Grp.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & Space(1) &
                                        CStr(w_Row.Item("DENKU_RM")).Trim
                         End If
                         '付箋色・付箋文字

@@ -26,7 +26,7 @@ Partial Module DepositJournalLoader
     ''' Returns 0 on success, 15 when the adapter reports Inv, -100 on cancel and -255 on any
     ''' other failure, with PO_ErrMsg set for failure and cancel.
     ''' </summary>
-    Private Function ReadWkData_Nyk_3_ToriskGrp(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Nyk_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Const CALLING_METHOD As String = CLS_METHOD & "ReadWkData_Nyk_3_ToriskGrp" & CLS_PARAM & "PI_frmSyori" & CLS_PARAM & "PO_ErrMsg"
 
@@ -39,7 +39,7 @@ Partial Module DepositJournalLoader
 
         Dim sSQL As String                  'SQL文
 
-        Dim nRtn As CommonDefinitions.Com01Err
+        Dim nRtn As Com01Def.Com01Err
 
         Dim nCnt As Integer
 
@@ -69,7 +69,7 @@ Partial Module DepositJournalLoader
             ' The column must exist even without departments because the loop reads it for the
             ' group key. Four spaces trim to "", so every row of a customer falls in one
             ' group.
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " SW.M28_BUGYO_BMN, "
             Else
                 sSQL = sSQL & " SPACE(4) AS M28_BUGYO_BMN, "
@@ -111,7 +111,7 @@ Partial Module DepositJournalLoader
             sSQL = sSQL & " WF23_SIWAKE_NYK AS SW "
             sSQL = sSQL & " INNER JOIN C83_BUGYO AS BSM ON "
             sSQL = sSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
-            sSQL = sSQL & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            sSQL = sSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             sSQL = sSQL & "   BSM.TENKI_KBN = " & genmKrkKbn.Nyk_3_Torisk & ") "
 
             sSQL = sSQL & "WHERE "
@@ -129,7 +129,7 @@ Partial Module DepositJournalLoader
             sSQL = sSQL & " SW.M32_TOKSK_RM, "
             sSQL = sSQL & " SW.M32_BUGYO_TORISK, "
             ' The SPACE(4) column is a constant, so it stays out of the grouping.
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " SW.M28_BUGYO_BMN, "
             End If
             sSQL = sSQL & " SW.DENKU_CD, "
@@ -161,7 +161,7 @@ Partial Module DepositJournalLoader
             ' Customer, then department, must lead the order. The loop only compares each row
             ' with the previous key, so a group split by other rows would open a second
             ' voucher.
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " WK.TOKSK_CD, WK.M28_BUGYO_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 sSQL = sSQL & " WK.TOKSK_CD, WK.KASI_KMK, WK.DENKU_CD "
@@ -169,12 +169,12 @@ Partial Module DepositJournalLoader
 
             '取得内容をﾊﾞｯｸｱｯﾌﾟ()
             rsWF22 = New DataSet()
-            nRtn = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, rsWF22, "")
+            nRtn = FK01.gcnnMain.ExecuteAdapter(sSQL, rsWF22, "")
             Select Case nRtn
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                 ' Returns without a message; the Finally block still disposes the data and
                 ' advances the progress.
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Return 15
                 Case Else
                     'SQL異常
@@ -223,7 +223,7 @@ Partial Module DepositJournalLoader
                         If g_nSyutuKjn = genmSyutuKjn.yyyymmdd Then
                             typKey.DEN_YMD = VoucherDateTo.Trim()
                         Else
-                            typKey.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim())
+                            typKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim())
                         End If
 
                         typKey.TORISK_CD = CStr(drRow("TOKSK_CD")).Trim()
@@ -288,7 +288,7 @@ Partial Module DepositJournalLoader
                             .KARI_HJO = ""
                         End If
 
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             ' Flag 1 takes the group's own department; otherwise the fixed
                             ' department in the master is used.
                             If CInt(drRow("C83_KARI_BMN_FL")) = 1 Then
@@ -324,13 +324,13 @@ Partial Module DepositJournalLoader
                         .KARI_ZEISYUBETSU = ""
                         .KARI_ZEIRIT = ""
 
-                        Select Case CType(drRow("C83_KARI_TORISK_KBN"), AppDefs.genmBubyoIToriskKbn)
+                        Select Case CType(drRow("C83_KARI_TORISK_KBN"), FKDef.genmBubyoIToriskKbn)
 
-                            Case AppDefs.genmBubyoIToriskKbn.Toksk
+                            Case FKDef.genmBubyoIToriskKbn.Toksk
 
                                 .KARI_TORISK = typKey.TOKSK_BUGYO_TORISK
 
-                            Case AppDefs.genmBubyoIToriskKbn.Sirsk
+                            Case FKDef.genmBubyoIToriskKbn.Sirsk
 
                                 .KARI_TORISK = CStr(drRow("M42_BUGYO_TORISK")).Trim()
 
@@ -348,7 +348,7 @@ Partial Module DepositJournalLoader
                             .KASI_HJO = ""
                         End If
 
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             If CInt(drRow("C83_KASI_BMN_FL")) = 1 Then
                                 .KASI_BMN = typKey.BUKA_BUGYO_BMN
                             Else
@@ -368,8 +368,8 @@ Partial Module DepositJournalLoader
                         .KASI_ZEIRIT = ""
 
                         ' Unlike the debit side, the credit side never takes a supplier code.
-                        Select Case CType(drRow("C83_KASI_TORISK_KBN"), AppDefs.genmBubyoIToriskKbn)
-                            Case AppDefs.genmBubyoIToriskKbn.Toksk
+                        Select Case CType(drRow("C83_KASI_TORISK_KBN"), FKDef.genmBubyoIToriskKbn)
+                            Case FKDef.genmBubyoIToriskKbn.Toksk
                                 .KASI_TORISK = typKey.TOKSK_BUGYO_TORISK
                             Case Else
                                 .KASI_TORISK = ""

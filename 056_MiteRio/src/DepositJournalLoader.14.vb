@@ -18,9 +18,9 @@ Partial Module DepositJournalLoader
     '            PI_IsAkaTenki = 赤転記
     '            PO_ErrMsg = エラーMSG
     ' RETURN   ：0:正常,0以外:異常
-    Private Function ReadWkData_Nyk_4_Gokei(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Nyk_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
         Dim nRet As Integer = -255
-        Dim nRead As CommonDefinitions.Com01Err
+        Dim nRead As Com01Def.Com01Err
         Dim sSql As String
         Dim daSIWAKE As DataSet = Nothing
         Dim NykSiwakeCnt As Integer
@@ -39,7 +39,7 @@ Partial Module DepositJournalLoader
             sSql = sSql & "FROM "
             sSql = sSql & " ("
             sSql = sSql & "SELECT "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " SW.M28_BUGYO_BMN, "
             Else
                 ' This keeps the column in the result so the loop can read it. It is not grouped
@@ -82,7 +82,7 @@ Partial Module DepositJournalLoader
             sSql = sSql & " INNER JOIN C83_BUGYO AS BSM ON "
             sSql = sSql & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled so they stay inside the string literal.
-            sSql = sSql & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            sSql = sSql & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             sSql = sSql & "   BSM.TENKI_KBN = " & 4 & ") "
 
             ' 条件部
@@ -97,7 +97,7 @@ Partial Module DepositJournalLoader
 
             ' グルーピング
             sSql = sSql & "GROUP BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " SW.M28_BUGYO_BMN, "
             End If
             sSql = sSql & " SW.DENKU_CD, "
@@ -127,7 +127,7 @@ Partial Module DepositJournalLoader
 
             ' ソート
             sSql = sSql & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' Department comes first in the sort because the loop finds department changes by
                 ' comparing each row with the one before it, so each department's rows must be
                 ' contiguous.
@@ -137,10 +137,10 @@ Partial Module DepositJournalLoader
             End If
 
             daSIWAKE = New DataSet()
-            nRead = AppGlobals.gcnnMain.ExecuteAdapter(sSql, daSIWAKE, "")
-            If nRead <> CommonDefinitions.Com01Err.Normal Then
+            nRead = FK01.gcnnMain.ExecuteAdapter(sSql, daSIWAKE, "")
+            If nRead <> Com01Def.Com01Err.Ok Then
                 ' データなし
-                If nRead = CommonDefinitions.Com01Err.Inv Then
+                If nRead = Com01Def.Com01Err.Inv Then
                     ' No data returns 15 with an empty message. Any exception leaves -255.
                     nRet = 15
                 Else
@@ -179,7 +179,7 @@ Partial Module DepositJournalLoader
                     If g_nSyutuKjn = genmSyutuKjn.IraiYmd Then
                         BeforeKey.DEN_YMD = VoucherDateTo.Trim()
                     Else
-                        BeforeKey.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim())
+                        BeforeKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim())
                     End If
                     BeforeKey.TORISK_CD = ""
                     BeforeKey.TORISK_RM = ""
@@ -236,7 +236,7 @@ Partial Module DepositJournalLoader
                     End If
 
                     ' 仕訳・入出金ワーク (C03-18A:1)　部門あり
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(drSiwake.Item("C83_KARI_BMN_FL")) = 1 Then
                             ' Flag 1 takes the row's own department, otherwise the fixed
                             ' department from the master.
@@ -285,7 +285,7 @@ Partial Module DepositJournalLoader
                     End If
 
                     ' 仕訳・入出金ワーク (C03-18A:2)　部門あり
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(drSiwake.Item("C83_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = BeforeKey.BUKA_BUGYO_BMN
                         Else
@@ -318,7 +318,7 @@ Partial Module DepositJournalLoader
                         If g_nSyutuKjn = genmSyutuKjn.IraiYmd Then
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(drSiwake.Item("DENKU_RM")).Trim()
                         Else
-                            .TEKIYOU = Right(DateConverter.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(drSiwake.Item("DENKU_RM")).Trim()
+                            .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(drSiwake.Item("DENKU_RM")).Trim()
                         End If
                     End If
 

@@ -14,12 +14,12 @@ Partial Module DepositJournalLoader
     ''' per row to g_SirSiwake.
     ''' </summary>
     Private Function ReadWkData_Sir_1_Denpyo( _
-        ByRef PI_frmSyori As ProgressForm, _
+        ByRef PI_frmSyori As FRM_COM09_001, _
         ByVal PI_IsAkaTenki As Boolean, _
         ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As String
-        Dim ERR_RTN As CommonDefinitions.Com01Err
+        Dim ERR_RTN As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim i As Integer
         Dim sirSiwakeCount As Integer
@@ -108,7 +108,7 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so that it stays inside the SQL
             ' literal.
-            strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   BSM.TENKI_KBN = " & 1 & ") "
             strSQL = strSQL & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             strSQL = strSQL & "  (SW.KAZEI_CD = M01H.KAZEI ) "
@@ -173,9 +173,9 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & " WK.DEN_YMD, WK.DATA_NO, WK.KASI_KMK, WK.DENKU_CD "
 
             ds = New DataSet
-            ERR_RTN = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            ERR_RTN = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             If ERR_RTN <> 0 Then
-                If ERR_RTN = CommonDefinitions.Com01Err.Inv Then
+                If ERR_RTN = Com01Def.Com01Err.Inv Then
                     ' Inv returns 15 without setting an error message.
                     ReadWkData_Sir_1_Denpyo = 15
                     Exit Function
@@ -206,7 +206,7 @@ Partial Module DepositJournalLoader
                         Tmp_Den.DATA_NO = CInt(.Item("DATA_NO"))
                         ' The slip number is left-padded to the configured digit width, and
                         ' descriptions use this padded form.
-                        Tmp_Den.DEN_NO = CStr(.Item("DEN_NO")).PadLeft(AppGlobals.gunyBUGYO_I_KETA_DEN_NO)
+                        Tmp_Den.DEN_NO = CStr(.Item("DEN_NO")).PadLeft(FK01.gunyBUGYO_I_KETA_DEN_NO)
                         Tmp_Den.DEN_YMD = CStr(.Item("DEN_YMD")).Trim
                         Tmp_Den.TEKI_NM1 = CStr(.Item("TEKI_NM1")).Trim
                         Tmp_Den.TEKI_NM2 = CStr(.Item("TEKI_NM2")).Trim
@@ -299,9 +299,9 @@ Partial Module DepositJournalLoader
                         End If
                         '部門課税区分取引先区分によって取引先を設定する
                         Select Case CInt(row.Item("C83_KARI_TORISK_KBN"))
-                            Case AppDefs.genmBubyoIToriskKbn.Sirsk
+                            Case FKDef.genmBubyoIToriskKbn.Sirsk
                                 .KARI_TORISK = Tmp_Den.SIRSK_BUGYO_TORISK
-                            Case AppDefs.genmBubyoIToriskKbn.JyuToksk
+                            Case FKDef.genmBubyoIToriskKbn.JyuToksk
                                 .KARI_TORISK = Tmp_Den.TOKSK_BUGYO_TORISK
                             Case Else
                                 .KARI_TORISK = ""
@@ -325,9 +325,9 @@ Partial Module DepositJournalLoader
                         .KASI_ZEIRIT = ""
 
                         Select Case CInt(row.Item("C83_KASI_TORISK_KBN"))
-                            Case AppDefs.genmBubyoIToriskKbn.Sirsk
+                            Case FKDef.genmBubyoIToriskKbn.Sirsk
                                 .KASI_TORISK = Tmp_Den.SIRSK_BUGYO_TORISK
-                            Case AppDefs.genmBubyoIToriskKbn.JyuToksk
+                            Case FKDef.genmBubyoIToriskKbn.JyuToksk
                                 .KASI_TORISK = Tmp_Den.TOKSK_BUGYO_TORISK
                             Case Else
                                 .KASI_TORISK = ""

@@ -14,7 +14,7 @@ Partial Module DepositJournalLoader
     ''' on success, 15 when the read returns Inv and -100 on cancel. Any other failure returns
     ''' -255 with PO_ErrMsg set.
     ''' </summary>
-    Private Function ReadWkData_Sir_2_DayGrp(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Sir_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Const THIS_PROCEDURE_NAME As String = "ReadWkData_Sir_2_DayGrp"
 
@@ -163,9 +163,9 @@ Partial Module DepositJournalLoader
 
             Select Case gcnnMain.ExecuteAdapter(sSQL, MySet, "")
 
-                Case CommonDefinitions.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     Return 15
 
                 Case Else
@@ -319,7 +319,7 @@ Partial Module DepositJournalLoader
                     ' Without a set description, the text is the slash-formatted date followed
                     ' by DENKU_RM.
                     If .TEKIYOU = "" Then
-                        .TEKIYOU = ToYMDFormat(GrpKey.DEN_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(MyRow.Item("DENKU_RM")).Trim
+                        .TEKIYOU = ToYMDFormat(GrpKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(MyRow.Item("DENKU_RM")).Trim
                     End If
 
                     .FUSEN_COLOR = CInt(MyRow.Item("C83_FUSEN_COLOR"))

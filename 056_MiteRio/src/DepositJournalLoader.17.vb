@@ -4,11 +4,11 @@ Option Explicit On
 Partial Module DepositJournalLoader
 
     'データ読み込み
-    Private Function ReadWkData_Sir_3_ToriskGrp(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Sir_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         ' Ret stays -255 on an exception or an unexpected read failure; 0 means success.
         Dim Ret As Integer = -255
-        Dim ErrCode As CommonDefinitions.Com01Err
+        Dim ErrCode As Com01Def.Com01Err
 
         Dim SQLStr As String
         Dim rs As DataSet = Nothing
@@ -38,7 +38,7 @@ Partial Module DepositJournalLoader
             SQLStr = SQLStr & " SW.M32_BUGYO_TORISK, "                      '得意先部課コード
             ' The department column must exist either way, because later code reads M28_BUGYO_BMN.
             ' The constant is left out of GROUP BY and ORDER BY.
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 SQLStr = SQLStr & " SW.M28_BUGYO_BMN, "                     '部課部門コード
             Else
                 '仕訳部門を使用しない場合は部門を空固定にする
@@ -98,7 +98,7 @@ Partial Module DepositJournalLoader
             SQLStr = SQLStr & " INNER JOIN C83_BUGYO AS BSM ON "
             SQLStr = SQLStr & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Doubling single quotes keeps the company code inside its SQL literal.
-            SQLStr = SQLStr & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            SQLStr = SQLStr & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             SQLStr = SQLStr & "   BSM.TENKI_KBN = " & 3 & ") "
             '↓2019/12/26 電子印鑑
             SQLStr = SQLStr & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
@@ -121,7 +121,7 @@ Partial Module DepositJournalLoader
             SQLStr = SQLStr & " SW.M42_SIRSK_RM, "                          '仕入先名
             SQLStr = SQLStr & " SW.M42_BUGYO_TORISK, "                      '仕入先部課コード
             SQLStr = SQLStr & " SW.M32_BUGYO_TORISK, "                      '得意先部課コード
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 SQLStr = SQLStr & " SW.M28_BUGYO_BMN, "                     '部課部門コード
             End If
             SQLStr = SQLStr & " SW.DENKU_CD, "                              '伝区コード
@@ -163,18 +163,18 @@ Partial Module DepositJournalLoader
             ' Supplier, tax handling and department come first, so rows sharing them arrive
             ' together. A break in that order would start another group below.
             SQLStr = SQLStr & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 SQLStr = SQLStr & " WK.SIRSK_CD, WK.TAX_PROC_FL, WK.M28_BUGYO_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 SQLStr = SQLStr & " WK.SIRSK_CD, WK.TAX_PROC_FL, WK.KASI_KMK, WK.DENKU_CD "
             End If
             rs = New DataSet
 
-            ErrCode = AppGlobals.gcnnMain.ExecuteAdapter(SQLStr, rs, "")
+            ErrCode = FK01.gcnnMain.ExecuteAdapter(SQLStr, rs, "")
             ' An invalid cursor returns 15 with no message. Any other failure keeps -255 and sets
             ' a message.
             If ErrCode <> 0 Then
-                If ErrCode = CommonDefinitions.Com01Err.Inv Then
+                If ErrCode = Com01Def.Com01Err.Inv Then
                     '無効なカーソルの場合
                     Ret = 15
                     GoTo ExitPath
@@ -221,7 +221,7 @@ Partial Module DepositJournalLoader
                     If g_nSyutuKjn = 0 Then
                         GrpKey.DEN_YMD = VoucherDateTo.Trim
                     Else
-                        GrpKey.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)
+                        GrpKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
 
                     GrpKey.TORISK_CD = CStr(WkRow.Item("SIRSK_CD")).Trim
@@ -281,7 +281,7 @@ Partial Module DepositJournalLoader
                         .KARI_HJO = ""
                     End If
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         ' Flag 1 takes the group's department; any other value takes the fixed
                         ' department from C83_BUGYO.
                         If CInt(WkRow.Item("C83_KARI_BMN_FL")) = 1 Then
@@ -295,7 +295,7 @@ Partial Module DepositJournalLoader
 
                     .KARI_GAK = CDec(WkRow.Item("KARI_GAK"))
                     .KARI_ZEI = CDec(WkRow.Item("KARI_ZEI"))
-                    .KARI_ZEIKEISAN = GetKariZeiKeisan(g_nSirTenkiKbn, GrpKey.TAX_PROC_FL, CType(CInt(WkRow.Item("ZEIDEN_FL")), AppDefs.genmZeidenFl), IsGyakuSiwake)
+                    .KARI_ZEIKEISAN = GetKariZeiKeisan(g_nSirTenkiKbn, GrpKey.TAX_PROC_FL, CType(CInt(WkRow.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), IsGyakuSiwake)
                     .KARI_ZEIKBN = CStr(WkRow.Item("BUGYO_I_ZEIKBN"))
                     ' Tax rate kind and rate are sent only with a non-blank tax class. The class
                     ' itself is stored untrimmed.
@@ -312,9 +312,9 @@ Partial Module DepositJournalLoader
                     ' Sirsk uses the supplier's partner code from the group key, and JyuToksk uses
                     ' the row's M32_BUGYO_TORISK. Any other value leaves the partner blank.
                     Select Case CInt(WkRow.Item("C83_KARI_TORISK_KBN"))
-                        Case AppDefs.genmBubyoIToriskKbn.Sirsk
+                        Case FKDef.genmBubyoIToriskKbn.Sirsk
                             .KARI_TORISK = GrpKey.SIRSK_BUGYO_TORISK
-                        Case AppDefs.genmBubyoIToriskKbn.JyuToksk
+                        Case FKDef.genmBubyoIToriskKbn.JyuToksk
                             .KARI_TORISK = CStr(WkRow.Item("M32_BUGYO_TORISK")).Trim
                         Case Else
                             .KARI_TORISK = ""
@@ -322,7 +322,7 @@ Partial Module DepositJournalLoader
 
                     .KASI_KMK = CStr(WkRow.Item("KASI_KMK")).Trim
                     .KASI_HJO = ""
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(WkRow.Item("C83_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = GrpKey.BUKA_BUGYO_BMN
                         Else
@@ -340,9 +340,9 @@ Partial Module DepositJournalLoader
                     .KASI_ZEISYUBETSU = ""
                     .KASI_ZEIRIT = ""
                     Select Case CInt(WkRow.Item("C83_KASI_TORISK_KBN"))
-                        Case AppDefs.genmBubyoIToriskKbn.Sirsk
+                        Case FKDef.genmBubyoIToriskKbn.Sirsk
                             .KASI_TORISK = GrpKey.SIRSK_BUGYO_TORISK
-                        Case AppDefs.genmBubyoIToriskKbn.JyuToksk
+                        Case FKDef.genmBubyoIToriskKbn.JyuToksk
                             .KASI_TORISK = CStr(WkRow.Item("M32_BUGYO_TORISK")).Trim
                         Case Else
                             .KASI_TORISK = ""

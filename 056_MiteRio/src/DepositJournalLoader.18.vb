@@ -12,7 +12,7 @@ Partial Module DepositJournalLoader
     ''' <summary>
     ''' 請求書から仕訳データとしてデータを振り分け仕訳ワークに作成する。(仕入)
     ''' </summary>
-    Private Function ReadWkData_Sir_4_Gokei(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean,
+    Private Function ReadWkData_Sir_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean,
                                             ByRef PO_ErrMsg As String) As Integer
 
         Const THIS_METHOD_NAME As String = "ReadWkData_Sir_4_Gokei"
@@ -20,7 +20,7 @@ Partial Module DepositJournalLoader
         ' exception occurs. Inv gives 15, cancel gives -100, success gives 0.
         ReadWkData_Sir_4_Gokei = -255
 
-        Dim status As CommonDefinitions.Com01Err
+        Dim status As Com01Def.Com01Err
         Dim cmnt As String = "", sql As String = ""
 
         Dim ds As DataSet = Nothing                          'データセット
@@ -46,7 +46,7 @@ Partial Module DepositJournalLoader
             sql = sql + "SELECT "
             ' Without department splitting, every row gets the same blank department and the
             ' column is left out of GROUP BY, so all rows fall into one group.
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sql = sql + " SW.M28_BUGYO_BMN, "
             Else
                 sql = sql + " SPACE(4) AS M28_BUGYO_BMN, "
@@ -107,27 +107,27 @@ Partial Module DepositJournalLoader
             sql = sql + " INNER JOIN C83_BUGYO AS BSM ON "
             sql = sql + "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled so it stays inside the SQL literal.
-            sql = sql + "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
-            sql = sql + "   BSM.TENKI_KBN = " & AppDefs.genmTenkiKbn.Sir & ") "
+            sql = sql + "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
+            sql = sql + "   BSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Sir & ") "
             sql = sql + " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             sql = sql + "  (SW.KAZEI_CD = M01H.KAZEI ) "
             sql = sql + "WHERE "
-            sql = sql + " SW.KEIJO_FL = " & AppDefs.genmKeijoFl.KEIJO & " AND "
+            sql = sql + " SW.KEIJO_FL = " & FKDef.genmKeijoFl.KEIJO & " AND "
 
             ' Drops tax correction and tax return rows that carry no tax and issue no tax
             ' voucher.
-            sql = sql + " NOT (SW.TAX_PROC_FL IN ( " & AppDefs.genmTaxProcFl.TAX_TEISEI & ", " & AppDefs.genmTaxProcFl.TAX_HENKYAKU & ") AND  SW.ZEI = 0 AND SW.ZEIDEN_FL = " & AppDefs.genmZeidenFl.HAKKO_NO & ") AND "
+            sql = sql + " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.TAX_TEISEI & ", " & FKDef.genmTaxProcFl.TAX_HENKYAKU & ") AND  SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.HAKKO_NO & ") AND "
 
             ' Reversal posting takes every row except KARI rows; normal posting takes only
             ' KARI rows.
             If PI_IsAkaTenki Then
-                sql = sql + " SW.DATA_KBN <> " & AppDefs.genmDataKbn.KARI & " "
+                sql = sql + " SW.DATA_KBN <> " & FKDef.genmDataKbn.KARI & " "
             Else
-                sql = sql + " SW.DATA_KBN = " & AppDefs.genmDataKbn.KARI & " "
+                sql = sql + " SW.DATA_KBN = " & FKDef.genmDataKbn.KARI & " "
             End If
 
             sql = sql + "GROUP BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sql = sql + " SW.M28_BUGYO_BMN, "
             End If
             sql = sql + " SW.DENKU_CD, "
@@ -164,7 +164,7 @@ Partial Module DepositJournalLoader
             sql = sql + " NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) "
 
             sql = sql + "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sql = sql + " WK.M28_BUGYO_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 sql = sql + " WK.KASI_KMK, WK.DENKU_CD "
@@ -175,9 +175,9 @@ Partial Module DepositJournalLoader
             '---------------------------------------------------------------------------
             ds = New DataSet()
 
-            status = AppGlobals.gcnnMain.ExecuteAdapter(sql, ds, cmnt)
-            If status <> CommonDefinitions.Com01Err.Suc Then
-                If status <> CommonDefinitions.Com01Err.Inv Then
+            status = FK01.gcnnMain.ExecuteAdapter(sql, ds, cmnt)
+            If status <> Com01Def.Com01Err.Ok Then
+                If status <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "奉行仕訳ワーク(仕入)の読み込みに失敗しました。"
                     Exit Try
                 Else
@@ -216,13 +216,13 @@ Partial Module DepositJournalLoader
                     If g_nSyutuKjn = DepositJournalLoader.genmSyutuKjn.Syuchu Then
                         procGrpOld.DEN_YMD = VoucherDateTo.Trim()
                     Else
-                        procGrpOld.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)
+                        procGrpOld.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
                     procGrpOld.TORISK_CD = ""
                     procGrpOld.TORISK_RM = ""
                     ' -1 is not one of the tax processing flags, so GetKariZeiKeisan gets no
                     ' flag for these summary records.
-                    procGrpOld.TAX_PROC_FL = CType(-1, AppDefs.genmTaxProcFl)
+                    procGrpOld.TAX_PROC_FL = CType(-1, FKDef.genmTaxProcFl)
                     procGrpOld.TOKSK_BUGYO_TORISK = ""
                     procGrpOld.SIRSK_BUGYO_TORISK = ""
                     procGrpOld.BUKA_BUGYO_BMN = CType(row.Item("M28_BUGYO_BMN"), String).Trim
@@ -285,7 +285,7 @@ Partial Module DepositJournalLoader
                         .KARI_HJO = ""
                     End If
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         ' Flag 1 posts to the current group's department; otherwise the fixed
                         ' department from C83 is used.
                         If CType(row.Item("C83_KARI_BMN_FL"), Integer) = 1 Then
@@ -299,7 +299,7 @@ Partial Module DepositJournalLoader
 
                     .KARI_GAK = CType(row.Item("KARI_GAK"), Decimal)
                     .KARI_ZEI = CType(row.Item("KARI_ZEI"), Decimal)
-                    .KARI_ZEIKEISAN = GetKariZeiKeisan(g_nSirTenkiKbn, procGrpOld.TAX_PROC_FL, CType(row.Item("ZEIDEN_FL"), AppDefs.genmZeidenFl), Gyaku)
+                    .KARI_ZEIKEISAN = GetKariZeiKeisan(g_nSirTenkiKbn, procGrpOld.TAX_PROC_FL, CType(row.Item("ZEIDEN_FL"), FKDef.genmZeidenFl), Gyaku)
                     .KARI_ZEIKBN = CType(row.Item("BUGYO_I_ZEIKBN"), String)
                     ' When the tax category is blank, the rate category and rate are left
                     ' blank too.
@@ -315,7 +315,7 @@ Partial Module DepositJournalLoader
                     .KASI_KMK = CType(row.Item("KASI_KMK"), String).Trim
                     .KASI_HJO = ""
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CType(row.Item("C83_KASI_BMN_FL"), Integer) = 1 Then
                             .KASI_BMN = procGrpOld.BUKA_BUGYO_BMN
                         Else
@@ -344,7 +344,7 @@ Partial Module DepositJournalLoader
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CType(row.Item("DENKU_RM"), String).Trim
                         Else
                             'n月のパターン(今回)
-                            .TEKIYOU = Right(DateConverter.Com06_99toDD(VoucherDateFrom), 4) & " " & CType(row.Item("DENKU_RM"), String).Trim
+                            .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CType(row.Item("DENKU_RM"), String).Trim
                         End If
                     End If
 

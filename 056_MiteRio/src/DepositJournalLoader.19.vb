@@ -15,7 +15,7 @@ Partial Module DepositJournalLoader
     ''' <param name="PI_MiharaiKasiKmk"></param>
     ''' <returns>0以外:失敗</returns>
     ''' <remarks>共通処理</remarks>
-    Private Function ReadWkData_Sha_1_Denpyo(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadWkData_Sha_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001,
                                              ByVal PI_IsAkaTenki As Boolean,
                                              ByRef PO_ErrMsg As String,
                                              Optional ByVal PI_MiharaiKariKmk As String = "",
@@ -23,7 +23,7 @@ Partial Module DepositJournalLoader
         ' Returns 0 on success, 15 when the adapter reports Inv (with no message), -100 when the
         ' user cancels, and stays -255 for any other failure.
         Dim intRet As Integer = -255
-        Dim udtError As CommonDefinitions.Com01Err
+        Dim udtError As Com01Def.Com01Err
         Dim strSql As String
         Dim rsWk As DataSet = Nothing
         ' New rows go after the existing ones. The index is the last used slot, so an empty array
@@ -101,7 +101,7 @@ Partial Module DepositJournalLoader
             strSql = strSql & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' string literal.
-            strSql = strSql & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSql = strSql & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSql = strSql & "   BSM.TENKI_KBN = " & 1 & ") "
 
             strSql = strSql & "WHERE "
@@ -156,9 +156,9 @@ Partial Module DepositJournalLoader
             strSql = strSql & " WK.DEN_YMD, WK.DATA_NO, WK.KARI_KMK, WK.DENKU_CD "
 
             rsWk = New DataSet
-            udtError = AppGlobals.gcnnMain.ExecuteAdapter(strSql, rsWk, "")
+            udtError = FK01.gcnnMain.ExecuteAdapter(strSql, rsWk, "")
             If udtError <> 0 Then
-                If udtError = CommonDefinitions.Com01Err.Inv Then
+                If udtError = Com01Def.Com01Err.Inv Then
                     intRet = 15
                     Exit Try
                 End If
@@ -179,7 +179,7 @@ Partial Module DepositJournalLoader
                     'ブレイク処理
                     If intDenyoKensu > 0 Then
                         '未払計上が発生している場合の処理
-                        If decMihaKin <> 0 AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari Then
+                        If decMihaKin <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             '未払仕訳を行配列に追加
                             intMaxRowInx = intMaxRowInx + 1
                             ReDim Preserve g_ShaSiwake(intMaxRowInx)
@@ -205,7 +205,7 @@ Partial Module DepositJournalLoader
                     udtGrpKey.DATA_NO = CInt(Item("DATA_NO"))
                     ' Left-padded with spaces to the configured width, e.g. "12" with width 6
                     ' becomes "    12".
-                    udtGrpKey.DEN_NO = CStr(Item("DEN_NO")).PadLeft(AppGlobals.gunyBUGYO_I_KETA_DEN_NO)
+                    udtGrpKey.DEN_NO = CStr(Item("DEN_NO")).PadLeft(FK01.gunyBUGYO_I_KETA_DEN_NO)
                     udtGrpKey.DEN_YMD = CStr(Item("DEN_YMD")).Trim
                     udtGrpKey.TEKI_NM1 = CStr(Item("TEKI_NM1")).Trim
                     udtGrpKey.TEKI_NM2 = CStr(Item("TEKI_NM2")).Trim
@@ -273,11 +273,11 @@ Partial Module DepositJournalLoader
                     .KARI_ZEIKBN = "    "               '税区分
                     .KARI_ZEISYUBETSU = ""              '税種別
                     .KARI_ZEIRIT = ""                   '税率
-                    Dim torisk_kbn_bugyo As AppDefs.genmBubyoIToriskKbn
+                    Dim torisk_kbn_bugyo As FKDef.genmBubyoIToriskKbn
                     ' Option Strict Off lets the Integer convert to the enum. Only the supplier
                     ' kind fills in a partner.
                     torisk_kbn_bugyo = CInt(Item("C83_KARI_TORISK_KBN"))
-                    If torisk_kbn_bugyo = AppDefs.genmBubyoIToriskKbn.Sirsk Then
+                    If torisk_kbn_bugyo = FKDef.genmBubyoIToriskKbn.Sirsk Then
                         .KARI_TORISK = udtGrpKey.SIRSK_BUGYO_TORISK
                     Else
                         .KARI_TORISK = ""
@@ -314,9 +314,9 @@ Partial Module DepositJournalLoader
                     .KASI_ZEISYUBETSU = ""                      '税種別
                     .KASI_ZEIRIT = ""                           '税率
                     '取引先
-                    Dim torisk_kbn_bugyo2 As AppDefs.genmBubyoIToriskKbn
+                    Dim torisk_kbn_bugyo2 As FKDef.genmBubyoIToriskKbn
                     torisk_kbn_bugyo2 = CInt(Item("C83_KASI_TORISK_KBN"))
-                    If torisk_kbn_bugyo2 = AppDefs.genmBubyoIToriskKbn.Sirsk Then
+                    If torisk_kbn_bugyo2 = FKDef.genmBubyoIToriskKbn.Sirsk Then
                         .KASI_TORISK = udtGrpKey.SIRSK_BUGYO_TORISK
                     Else
                         .KASI_TORISK = ""
@@ -371,7 +371,7 @@ Partial Module DepositJournalLoader
             'ブレイク処理
             If intDenyoKensu > 0 Then
                 '未払計上が発生している場合の処理
-                If decMihaKin <> 0 AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari Then
+                If decMihaKin <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     '未払仕訳を行配列に追加
                     intMaxRowInx = intMaxRowInx + 1
                     ReDim Preserve g_ShaSiwake(intMaxRowInx)

@@ -17,7 +17,7 @@ Partial Module DepositJournalLoader
             ' after each of the two reversing loops. Without the reversing pass only the first 100
             ' is used. Example: all four kinds with Mi and Ari give 4 x 300 = 1200.
             If g_nOutKbn = genmOutKbn.Mi And
-                AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 addStep = 300
             Else
                 addStep = 100
@@ -61,7 +61,7 @@ Partial Module DepositJournalLoader
             ' This uses 200 per kind instead of 300. Example: all four kinds with Mi and Ari give
             ' 800; without them, 400.
             If g_nOutKbn = genmOutKbn.Mi And
-                AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 addStep = 200
             Else
                 addStep = 100
@@ -93,25 +93,25 @@ Partial Module DepositJournalLoader
             If g_nOutKbn = genmOutKbn.All Then
                 If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                     stepAll += 100  '消費税あり分
-                    If AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         stepAll += 200  '赤伝黒伝両方存在するデータあり
                     End If
                 End If
                 If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                     stepAll += 100
-                    If AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         stepAll += 100  '赤伝黒伝両方存在するデータあり
                     End If
                 End If
                 If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                     stepAll += 100  '消費税あり分
-                    If AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         stepAll += 200  '赤伝黒伝両方存在するデータあり
                     End If
                 End If
                 If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                     stepAll += 100
-                    If AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         stepAll += 100  '赤伝黒伝両方存在するデータあり
                     End If
                 End If
@@ -143,14 +143,14 @@ Partial Module DepositJournalLoader
     End Function
 
     '売上ワークデータ作成
-    Private Function MakeWkData_Uri(ByRef PI_frmSyori As ProgressForm,
+    Private Function MakeWkData_Uri(ByRef PI_frmSyori As FRM_COM09_001,
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
         ' Returns 0 on success, -100 when the user cancels, and -255 on any failure. On a failure
         ' PO_ErrMsg is filled either here or by the called routine.
         MakeWkData_Uri = -255
 
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim strSql As String
 
         Dim DS_KURO As DataSet = Nothing
@@ -178,7 +178,7 @@ Partial Module DepositJournalLoader
             ' the same condition that gives 300 instead of 100 in SetStepInfo, so the two must
             ' change together.
             If g_nOutKbn = genmOutKbn.Mi And
-                    AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
 
                 '現在データ検索
                 strSql = ""
@@ -196,10 +196,10 @@ Partial Module DepositJournalLoader
                 strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Genzai & " "
 
                 DS_KURO = New DataSet 'データセットオブジェクトの生成
-                ret = AppGlobals.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
+                ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
                 Select Case ret
                     ' Inv is accepted along with Ok, so only the other codes abort the step.
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "奉行仕訳ワーク(売上)の読み込みに失敗しました。"
@@ -264,12 +264,12 @@ Partial Module DepositJournalLoader
                 strSql = strSql & " UHL.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
                 ' Single quotes in the company code are doubled so the string literal stays
                 ' intact.
-                strSql = strSql & " UHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+                strSql = strSql & " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 DS_AKA = New DataSet 'データセットオブジェクトの生成
-                ret = AppGlobals.gcnnMain.ExecuteAdapter(strSql, DS_AKA, "")   'rsを実行してDataSetに格納
+                ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_AKA, "")   'rsを実行してDataSetに格納
                 Select Case ret
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "売上履歴データヘッダの読み込みに失敗しました。"
@@ -343,7 +343,7 @@ Partial Module DepositJournalLoader
     End Function
 
     '入金ワークデータ作成
-    Private Function MakeWkData_Nyk(ByRef PI_frmSyori As ProgressForm,
+    Private Function MakeWkData_Nyk(ByRef PI_frmSyori As FRM_COM09_001,
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
         ' This has the same flow and return codes as MakeWkData_Uri, for receipt tables. It adds
@@ -351,7 +351,7 @@ Partial Module DepositJournalLoader
         ' budget.
         MakeWkData_Nyk = -255
 
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim strSql As String
 
         Dim DS_KURO As DataSet = Nothing
@@ -375,7 +375,7 @@ Partial Module DepositJournalLoader
                                      m_Step_MakeWk.PbrMax)
 
             If g_nOutKbn = genmOutKbn.Mi And
-                    AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
 
                 '現在データ検索
                 strSql = ""
@@ -389,9 +389,9 @@ Partial Module DepositJournalLoader
                 strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Genzai & " "
 
                 DS_KURO = New DataSet 'データセットオブジェクトの生成
-                ret = AppGlobals.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
+                ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
                 Select Case ret
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "奉行仕訳ワーク(入金)の読み込みに失敗しました。"
@@ -443,12 +443,12 @@ Partial Module DepositJournalLoader
                 strSql = strSql & " NHL.LOG_FL = " & enmLogFl.Rireki & " AND "
                 strSql = strSql & " NHL.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
                 ' Single quotes are doubled so the company code cannot break the string literal.
-                strSql = strSql & " NHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+                strSql = strSql & " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 DS_AKA = New DataSet 'データセットオブジェクトの生成
-                ret = AppGlobals.gcnnMain.ExecuteAdapter(strSql, DS_AKA, "")   'rsを実行してDataSetに格納
+                ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_AKA, "")   'rsを実行してDataSetに格納
                 Select Case ret
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "入金履歴データヘッダの読み込みに失敗しました。"
@@ -514,14 +514,14 @@ Partial Module DepositJournalLoader
     End Function
 
     '仕入ワークデータ作成
-    Private Function MakeWkData_Sir(ByRef PI_frmSyori As ProgressForm,
+    Private Function MakeWkData_Sir(ByRef PI_frmSyori As FRM_COM09_001,
                                     ByRef PO_ErrMsg As String _
                                     ) As Integer
         ' This has the same flow and return codes as MakeWkData_Uri, for purchase tables. It adds
         ' its share to the same running m_Step_MakeWk.PbrVal.
         MakeWkData_Sir = -255
 
-        Dim ret As CommonDefinitions.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim strSql As String
 
         Dim DS_KURO As DataSet = Nothing
@@ -543,7 +543,7 @@ Partial Module DepositJournalLoader
                                      m_Step_MakeWk.PbrMax)
 
             If g_nOutKbn = genmOutKbn.Mi And
-                    AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
 
                 '現在データ検索
                 strSql = ""
@@ -559,9 +559,9 @@ Partial Module DepositJournalLoader
                 strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Genzai & " "
 
                 DS_KURO = New DataSet 'データセットオブジェクトの生成
-                ret = AppGlobals.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
+                ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
                 Select Case ret
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "奉行仕訳ワーク(仕入)の読み込みに失敗しました。"
@@ -613,12 +613,12 @@ Partial Module DepositJournalLoader
                 strSql = strSql & " SHL.LOG_FL = " & enmLogFl.Rireki & " AND "
                 strSql = strSql & " SHL.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
                 ' Single quotes are doubled so the company code cannot break the string literal.
-                strSql = strSql & " SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+                strSql = strSql & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 DS_AKA = New DataSet 'データセットオブジェクトの生成
-                ret = AppGlobals.gcnnMain.ExecuteAdapter(strSql, DS_AKA, "")   'rsを実行してDataSetに格納
+                ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_AKA, "")   'rsを実行してDataSetに格納
                 Select Case ret
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '処理なし
                     Case Else
                         PO_ErrMsg = "仕入履歴データヘッダの読み込みに失敗しました。"

@@ -20,7 +20,7 @@ Partial Module DepositJournalLoader
     ''' 上記外エラー(処理中断)
     ''' </returns>
     ''' <remarks></remarks>
-    Private Function ReadWkData_Sha_2_DayGrp(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadWkData_Sha_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001,
                                              ByVal PI_IsAkaTenki As Boolean,
                                              ByRef PO_ErrMsg As String,
                                              Optional PI_MiharaiKariKmk As String = "",
@@ -28,7 +28,7 @@ Partial Module DepositJournalLoader
 
         ' Stays -255 for any failure other than no data or cancel; only a full pass sets 0.
         Dim lngRtn As Integer = -255
-        Dim lngSqlRtn As CommonDefinitions.Com01Err
+        Dim lngSqlRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim dstWk As DataSet = Nothing
         ' Entries are appended after whatever the array already holds, so it must be allocated
@@ -52,7 +52,7 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & "SELECT "
             strSQL = strSQL & " SW.DEN_YMD, "                       '伝票日付
             '各項目とも、固定桁数にセットする。
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
                 strSQL = strSQL & " SW.M28_BUGYO_BMN, "                   '仕訳部門  (ＡＳ= SIWAKE_BMN)
             Else                                                    '請求仕訳・支払仕訳部門(なし)
                 ' A four-space placeholder keeps the column present, so the row code can read
@@ -96,7 +96,7 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & " INNER JOIN C83_BUGYO AS BSM ON "                        '--- 部課マスタ
             strSQL = strSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled so it stays a single SQL string literal.
-            strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   BSM.TENKI_KBN = " & CStr(2) & ") "        '     支払
             strSQL = strSQL & "WHERE "                              '-------------- 抽出条件
             If PI_IsAkaTenki = True Then    ' 赤・転記済の場合
@@ -108,7 +108,7 @@ Partial Module DepositJournalLoader
             End If
             strSQL = strSQL & "GROUP BY "                           '----------- グルーピング
             strSQL = strSQL & " SW.DEN_YMD, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
                 strSQL = strSQL & " SW.M28_BUGYO_BMN, "
             End If
             strSQL = strSQL & " SW.DENKU_CD, "                      '伝区コード
@@ -135,7 +135,7 @@ Partial Module DepositJournalLoader
             ' total.
             strSQL = strSQL & " NOT (WK.KIN = 0 AND WK.ZEIOFF = 0 AND WK.ZEI = 0) "         '   0円除外
             strSQL = strSQL & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
                 ' Break detection below compares each row only with the previous one, so the
                 ' order must start with date and then department. Any other leading key would
                 ' split one group into several unpaid-balance entries.
@@ -146,11 +146,11 @@ Partial Module DepositJournalLoader
 
             '----データセット取得
             dstWk = New DataSet
-            lngSqlRtn = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dstWk, "")
+            lngSqlRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, dstWk, "")
             If lngSqlRtn <> 0 Then
                 ' Inv from the adapter is reported as 15, no matching data, with an empty
                 ' message.
-                If lngSqlRtn = CommonDefinitions.Com01Err.Inv Then
+                If lngSqlRtn = Com01Def.Com01Err.Inv Then
                     lngRtn = 15
                     Exit Try
                 End If
@@ -184,7 +184,7 @@ Partial Module DepositJournalLoader
                     '   未払金額計が0以外の場合（上の処理により1レコードの場合この方法で未払金額をセットする）
                     If intWk_Idx > 0 Then
                         '   表示形態が無しの場合、未払データを仕訳ワークへ書き込む
-                        If decMihaKin <> 0 AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari Then
+                        If decMihaKin <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             ' The unpaid-balance entry is appended after the group's last row.
                             ' It must be written before the key is reset below, because it
                             ' takes its date and voucher number from the group just finished.
@@ -267,7 +267,7 @@ Partial Module DepositJournalLoader
                         ' same rule.
                         .KARI_HJO = ""
                     End If
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
                         ' Flag 1 takes the department from the group key; any other value
                         ' takes the fixed master department.
                         If CInt(drWk.Item("C83_KARI_BMN_FL")) = 1 Then
@@ -298,7 +298,7 @@ Partial Module DepositJournalLoader
                     Else
                         .KASI_HJO = ""
                     End If
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then    '請求仕訳・支払仕訳部門(あり)
                         If CInt(drWk.Item("C83_KASI_BMN_FL")) = 1 Then
                             '部課部門の転記元区分が支払データ(支払明細.仕訳部門)の場合
                             .KASI_BMN = udtGrpKey.BUKA_BUGYO_BMN
@@ -329,7 +329,7 @@ Partial Module DepositJournalLoader
                     If .TEKIYOU = "" Then
                         ' The fallback description is the slip date in slash form, a space and
                         ' the slip abbreviation.
-                        .TEKIYOU = DateConverter.ToYMDFormat(udtGrpKey.DEN_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(drWk.Item("DENKU_RM")).Trim()
+                        .TEKIYOU = Com06.ToYMDFormat(udtGrpKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(drWk.Item("DENKU_RM")).Trim()
                     End If
 
                     .FUSEN_COLOR = drWk.Item("C83_FUSEN_COLOR")                     '付箋色
@@ -371,7 +371,7 @@ Partial Module DepositJournalLoader
             '   表示形態が無しの場合、未払データを仕訳ワークへ書き込む
             If intWk_Idx > 0 Then
                 ' 未払計が0円ではなく、支払時の未払オプションが"あり"の場合
-                If decMihaKin <> 0 AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari Then
+                If decMihaKin <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     ' Closes the final group the same way as a break inside the loop, since no
                     ' later row triggers it.
                     intShaSiwake_Idx = intShaSiwake_Idx + 1
@@ -468,7 +468,7 @@ Partial Module DepositJournalLoader
             .KASI_ZEIRIT = ""                   '消費税率
             .KASI_TORISK = PI_MiharaiKasiTorisk   '貸方取引先名
 
-            .TEKIYOU = DateConverter.ToYMDFormat(PI_GrpKey.DEN_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD)                   '摘要
+            .TEKIYOU = Com06.ToYMDFormat(PI_GrpKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)                   '摘要
             .FUSEN_COLOR = 0                    '付箋色
             .FUSEN_MOJI = ""                    '付箋文字列
 

@@ -36,12 +36,12 @@ Partial Module DepositJournalLoader
     ''' <param name="PI_MiharaiKariKmk"><未払科目借方>                      |I</param>
     ''' <param name="PI_MiharaiKasiKmk"><未払科目貸方>                      |I</param>
     ''' <returns>ReadWkData_Sha_3_ToriskGrp = <リターンコード></returns>
-    Private Function ReadWkData_Sha_3_ToriskGrp(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean,
+    Private Function ReadWkData_Sha_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean,
                                                 ByRef PO_ErrMsg As String,
                                                 Optional PI_MiharaiKariKmk As String = "",
                                                 Optional PI_MiharaiKasiKmk As String = "") As Integer
 
-        Dim r As CommonDefinitions.Com01Err     'リターン値
+        Dim r As Com01Def.Com01Err     'リターン値
         Dim strSQL As String                    'SQL文
         Dim dsMain As DataSet = Nothing
         ' New lines are appended after whatever g_ShaSiwake already holds, so the array must be
@@ -77,7 +77,7 @@ Partial Module DepositJournalLoader
                 strSQL &= " SW.SIRSK_CD, "
                 strSQL &= " SW.M42_SIRSK_RM, "
                 strSQL &= " SW.M42_BUGYO_TORISK, "        '取引先 & 部項 s
-                If (AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+                If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                     strSQL &= " SW.M28_BUGYO_BMN, "       '部門 s
                 Else
                     ' The constant column keeps M28_BUGYO_BMN readable by name in the loop. It
@@ -132,7 +132,7 @@ Partial Module DepositJournalLoader
                 strSQL &= "  (SW.DENKU_CD = BSM.DENKU_CD AND "
                 ' Single quotes are doubled so the company code stays inside the SQL string
                 ' literal.
-                strSQL &= "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+                strSQL &= "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
                 strSQL &= "   BSM.TENKI_KBN = " & 3 & ") "
 
                 'WHERE句
@@ -149,7 +149,7 @@ Partial Module DepositJournalLoader
                 strSQL &= " SW.M42_SIRSK_RM, "
                 strSQL &= " SW.M42_BUGYO_TORISK, "
 
-                If (AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+                If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                     strSQL &= " SW.M28_BUGYO_BMN, "       '部門 s
                 End If
 
@@ -184,7 +184,7 @@ Partial Module DepositJournalLoader
 
                 'ORDER BY句 
                 strSQL &= "ORDER BY "
-                If (AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+                If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                     ' The loop below starts a new group whenever the supplier (and department)
                     ' code changes, so rows of one group must arrive next to each other. This sort
                     ' order is what guarantees that.
@@ -197,9 +197,9 @@ Partial Module DepositJournalLoader
             'SQL文の実行
             dsMain = New DataSet
 
-            r = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dsMain, "")
+            r = FK01.gcnnMain.ExecuteAdapter(strSQL, dsMain, "")
             If (r <> 0) Then
-                If (r = CommonDefinitions.Com01Err.Inv) Then
+                If (r = Com01Def.Com01Err.Inv) Then
                     ' No message is set for this result, so the caller must act on the code alone.
                     ReadWkData_Sha_3_ToriskGrp = 15
                 Else
@@ -224,7 +224,7 @@ Partial Module DepositJournalLoader
                         ' A total line is added only when the group's accrued total is non-zero
                         ' and the accrued option is on. It carries DENPYO_FL " ", so it stays
                         ' inside the group's voucher.
-                        If (decMihaKinTotal <> 0 AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari) Then
+                        If (decMihaKinTotal <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari) Then
                             '未払額合計行の出力
                             i_intGyo = i_intGyo + 1
                             ReDim Preserve g_ShaSiwake(i_intGyo)
@@ -259,7 +259,7 @@ Partial Module DepositJournalLoader
                     If g_nSyutuKjn = 0 Then
                         Key.DEN_YMD = VoucherDateTo.Trim()                        '伝票日付（合計行は期間中の伝票は無いため期間終了日を表示させる）
                     Else
-                        Key.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim())          '伝票日付（指定年月の年＋指定月＋01 ）
+                        Key.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim())          '伝票日付（指定年月の年＋指定月＋01 ）
                     End If
 
                     Key.TORISK_CD = CStr(dsMain.Tables(0).Rows(i)("SIRSK_CD")).Trim          '取引先コード
@@ -322,7 +322,7 @@ Partial Module DepositJournalLoader
                         .KARI_HJO = ""
                     End If
                     '仕入先、部項付取引先コードorデフォルト部門
-                    If (AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+                    If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                         If CInt(dsMain.Tables(0).Rows(i)("C83_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = Key.BUKA_BUGYO_BMN
                         Else
@@ -339,7 +339,7 @@ Partial Module DepositJournalLoader
                     .KARI_ZEIRIT = ""
                     '仕入先、部項付取引先コードorデフォルト部門
                     Select Case CInt(dsMain.Tables(0).Rows(i)("C83_KARI_TORISK_KBN"))
-                        Case AppDefs.genmBubyoIToriskKbn.Sirsk     '仕入先の時は部項付取引先コードを設定する
+                        Case FKDef.genmBubyoIToriskKbn.Sirsk     '仕入先の時は部項付取引先コードを設定する
                             .KARI_TORISK = Key.SIRSK_BUGYO_TORISK       '取引先（部項付）
                         Case Else
                             .KARI_TORISK = ""
@@ -352,7 +352,7 @@ Partial Module DepositJournalLoader
                     Else
                         .KASI_HJO = ""
                     End If
-                    If (AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+                    If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                         If CInt(dsMain.Tables(0).Rows(i)("C83_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Key.BUKA_BUGYO_BMN
                         Else
@@ -380,7 +380,7 @@ Partial Module DepositJournalLoader
                     .KASI_ZEIRIT = ""
                     '取引先部分のみ部項付き取引先関連の設定
                     Select Case CInt(dsMain.Tables(0).Rows(i)("C83_KASI_TORISK_KBN"))
-                        Case AppDefs.genmBubyoIToriskKbn.Sirsk     '仕入先の時は部項付取引先コードを設定する
+                        Case FKDef.genmBubyoIToriskKbn.Sirsk     '仕入先の時は部項付取引先コードを設定する
                             .KASI_TORISK = Key.SIRSK_BUGYO_TORISK       '取引先(部項付)
                         Case Else
                             .KASI_TORISK = ""
@@ -429,7 +429,7 @@ Partial Module DepositJournalLoader
             If (iDenGyoCount > 0) Then
                 '未払額の集計
                 '（未払額と部項付取引先はブレイクキーの同じグループ内で１つのはず...）
-                If (decMihaKinTotal <> 0 AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari) Then
+                If (decMihaKinTotal <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari) Then
                     '未払額合計行の出力
                     i_intGyo = i_intGyo + 1
                     ReDim Preserve g_ShaSiwake(i_intGyo)

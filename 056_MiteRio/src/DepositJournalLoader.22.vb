@@ -24,7 +24,7 @@ Partial Module DepositJournalLoader
     ''' <param name="PI_MiharaiKariKmk">未払仕訳の場合に設定する科目ｺｰﾄﾞ【借方】（未設定ならString.Empty）</param>
     ''' <param name="PI_MiharaiKasiKmk">未払仕訳の場合に設定する科目ｺｰﾄﾞ【貸方】（未設定ならString.Empty）</param>
     ''' <returns>0:正常、0以外:エラーコード</returns>
-    Private Function ReadWkData_Sha_4_Gokei(ByRef PI_frmSyori As ProgressForm, _
+    Private Function ReadWkData_Sha_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, _
                     ByVal PI_IsAkaTenki As Boolean, _
                     ByRef PO_ErrMsg As String, _
                     Optional ByVal PI_MiharaiKariKmk As String = "", _
@@ -33,7 +33,7 @@ Partial Module DepositJournalLoader
         ' other than Inv.
         Dim lngSt As Integer = -255    '戻り値
 
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim dst As DataSet = Nothing
         ' Entries are appended after whatever g_ShaSiwake already holds, so the array must be
@@ -59,7 +59,7 @@ Partial Module DepositJournalLoader
             strSQL += "FROM "
             strSQL += " ("
             strSQL += "SELECT "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL += " SW.M28_BUGYO_BMN, "
             Else
                 ' Without department split every row gets the same blank code (four spaces, empty
@@ -104,7 +104,7 @@ Partial Module DepositJournalLoader
             strSQL += " INNER JOIN C83_BUGYO AS BSM ON "
             strSQL += "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays intact.
-            strSQL += "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL += "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL += "   BSM.TENKI_KBN = " & 4 & ") "
             strSQL += "WHERE "
             If PI_IsAkaTenki = True Then
@@ -113,7 +113,7 @@ Partial Module DepositJournalLoader
                 strSQL += " SW.DATA_KBN = " & 0 & " "
             End If
             strSQL += "GROUP BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL += " SW.M28_BUGYO_BMN, "
             End If
             strSQL += " SW.DENKU_CD, "
@@ -141,7 +141,7 @@ Partial Module DepositJournalLoader
             strSQL += " NOT (WK.KIN = 0 AND WK.ZEIOFF = 0 AND WK.ZEI = 0) "
 
             strSQL += "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' The department break below and the merging in Fukugou_KariKmk both depend on
                 ' this order. Rows arrive grouped by department, and within a department the lines
                 ' with the same debit account are adjacent.
@@ -156,9 +156,9 @@ Partial Module DepositJournalLoader
             dst = New DataSet
             ' On failure lngSt stays -255, except that Com01Err.Inv gives 15. Exit Try still runs
             ' Finally.
-            rtn = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dst, String.Empty)
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, dst, String.Empty)
             If rtn <> 0 Then
-                If rtn = CommonDefinitions.Com01Err.Inv Then
+                If rtn = Com01Def.Com01Err.Inv Then
                     'システムエラー
                     lngSt = 15
                 Else
@@ -181,7 +181,7 @@ Partial Module DepositJournalLoader
                     '前回部門の処理…未払仕訳の作成
                     If nMihaNo > 0 Then
                         '未払
-                        If decMihaKin <> 0D AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari Then
+                        If decMihaKin <> 0D AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             ' An accrued entry is appended after the group's last line only when
                             ' the option is on and the group's MIHA_KIN total is non-zero. It
                             ' shares the group's voucher date and number.
@@ -212,7 +212,7 @@ Partial Module DepositJournalLoader
                     If g_nSyutuKjn = 0 Then
                         CurGrp.DEN_YMD = VoucherDateTo.Trim
                     Else
-                        CurGrp.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)
+                        CurGrp.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
                     '切り替わり項目の初期化
                     CurGrp.TORISK_CD = String.Empty
@@ -287,7 +287,7 @@ Partial Module DepositJournalLoader
                     End If
 
                     '借方部門
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CType(dst.Tables(0).Rows(nRow)("C83_KARI_BMN_FL"), Integer) = 1 Then
                             ' Flag 1 takes the group's department. Otherwise the fixed department
                             ' from C83_BUGYO is used.
@@ -328,7 +328,7 @@ Partial Module DepositJournalLoader
                     End If
 
                     '貸方部門
-                    If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CType(dst.Tables(0).Rows(nRow)("C83_KASI_BMN_FL"), Integer) = 1 Then
                             .KASI_BMN = CurGrp.BUKA_BUGYO_BMN
                         Else
@@ -378,7 +378,7 @@ Partial Module DepositJournalLoader
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CType(dst.Tables(0).Rows(nRow)("DENKU_RM"), String).Trim
                         Else
                             '伝票日付指定の場合
-                            .TEKIYOU = Right(DateConverter.Com06_99toDD(VoucherDateFrom), 4) & " " & CType(dst.Tables(0).Rows(nRow)("DENKU_RM"), String).Trim
+                            .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CType(dst.Tables(0).Rows(nRow)("DENKU_RM"), String).Trim
                         End If
                     End If
                     '付箋色、付箋文字
@@ -416,7 +416,7 @@ Partial Module DepositJournalLoader
             '最後の部門の未払仕訳の作成
             If nMihaNo > 0 Then
                 '未払
-                If decMihaKin <> 0D AndAlso AppGlobals.gunyMIHARAI_OPTION = AppDefs.genmMiharaiOption.Ari Then
+                If decMihaKin <> 0D AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     nWkNo += 1
                     ReDim Preserve g_ShaSiwake(nWkNo)
                     nMihaNo += 1
@@ -561,8 +561,8 @@ Partial Module DepositJournalLoader
     ''' <param name="PI_IsGyakuSiwake">逆仕訳判断</param>
     ''' <returns>消費税計算区分（"1"：外税/非課税/不課税、"2"：内税）</returns>
     Private Function GetKasiZeiKeisan(ByVal PI_TenkiKbn As DepositJournalLoader.genmTenkiKbn, _
-                                      ByVal PI_TaxProcFl As AppDefs.genmTaxProcFl, _
-                                      ByVal PI_ZeidenFl As AppDefs.genmZeidenFl, _
+                                      ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+                                      ByVal PI_ZeidenFl As FKDef.genmZeidenFl, _
                                       ByVal PI_IsGyakuSiwake As Boolean) As String
         ' Returns "1" or "2". PI_IsGyakuSiwake gives the same value in every branch, so the result
         ' depends only on the other inputs. Transfer kinds other than Denpyo and ToriskGrp always
@@ -572,12 +572,12 @@ Partial Module DepositJournalLoader
         Select Case PI_TenkiKbn
             Case genmTenkiKbn.Denpyo, genmTenkiKbn.ToriskGrp
                 Select Case PI_TaxProcFl
-                    Case AppDefs.genmTaxProcFl.SeiqSoto   '請求書単位-外税基準
-                        If AppGlobals.gunyZEI_SANSYUTU = AppDefs.genmZeiSansyutu.Gyou Then
+                    Case FKDef.genmTaxProcFl.SeiqSoto   '請求書単位-外税基準
+                        If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
                             '------------------
                             '行ごとに計算取込
                             '------------------
-                            If PI_ZeidenFl = AppDefs.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 rtn = "2" '内税
                             Else
                                 If PI_IsGyakuSiwake = True Then
@@ -590,7 +590,7 @@ Partial Module DepositJournalLoader
                             '------------------
                             '契約ごとに計算取込
                             '------------------
-                            If PI_ZeidenFl = AppDefs.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 rtn = "2" '内税
                             Else
                                 If PI_IsGyakuSiwake = True Then
@@ -600,13 +600,13 @@ Partial Module DepositJournalLoader
                                 End If
                             End If
                         End If
-                    Case AppDefs.genmTaxProcFl.DenSoto, AppDefs.genmTaxProcFl.DenMeisaiSoto '伝票単位／内訳単位-外税基準
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto '伝票単位／内訳単位-外税基準
                         If PI_IsGyakuSiwake = True Then
                             rtn = "1" '外税/非課税/不課税
                         Else
                             rtn = "1" '外税/非課税/不課税
                         End If
-                    Case AppDefs.genmTaxProcFl.DenUti '伝票単位／内訳単位-内税基準
+                    Case FKDef.genmTaxProcFl.DenUti '伝票単位／内訳単位-内税基準
                         If PI_IsGyakuSiwake = True Then
                             rtn = "2" '内税
                         Else
@@ -620,7 +620,7 @@ Partial Module DepositJournalLoader
                         End If
                 End Select
             Case Else
-                If PI_ZeidenFl = AppDefs.genmZeidenFl.ZeiLine Then
+                If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                     rtn = "2" '内税
                 Else
                     If PI_IsGyakuSiwake = True Then
@@ -644,8 +644,8 @@ Partial Module DepositJournalLoader
     ''' <param name="PI_IsGyakuSiwake">逆仕訳判断</param>
     ''' <returns>消費税計算区分（"1"：外税/非課税/不課税、"2"：内税）</returns>
     Private Function GetKariZeiKeisan(ByVal PI_TenkiKbn As DepositJournalLoader.genmTenkiKbn, _
-                                      ByVal PI_TaxProcFl As AppDefs.genmTaxProcFl, _
-                                      ByVal PI_ZeidenFl As AppDefs.genmZeidenFl, _
+                                      ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+                                      ByVal PI_ZeidenFl As FKDef.genmZeidenFl, _
                                       ByVal PI_IsGyakuSiwake As Boolean) As String
         ' Same as GetKasiZeiKeisan, except that DenSoto and DenMeisaiSoto give "2" here when
         ' PI_ZeidenFl is ZeiLine.
@@ -654,12 +654,12 @@ Partial Module DepositJournalLoader
         Select Case PI_TenkiKbn
             Case genmTenkiKbn.Denpyo, genmTenkiKbn.ToriskGrp
                 Select Case PI_TaxProcFl
-                    Case AppDefs.genmTaxProcFl.SeiqSoto   '請求書単位-外税基準
-                        If AppGlobals.gunyZEI_SANSYUTU = AppDefs.genmZeiSansyutu.Gyou Then
+                    Case FKDef.genmTaxProcFl.SeiqSoto   '請求書単位-外税基準
+                        If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
                             '------------------
                             '行ごとに計算取込
                             '------------------
-                            If PI_ZeidenFl = AppDefs.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 rtn = "2" '内税
                             Else
                                 If PI_IsGyakuSiwake = True Then
@@ -672,7 +672,7 @@ Partial Module DepositJournalLoader
                             '------------------
                             '契約ごとに計算取込
                             '------------------
-                            If PI_ZeidenFl = AppDefs.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 rtn = "2" '内税
                             Else
                                 If PI_IsGyakuSiwake = True Then
@@ -682,8 +682,8 @@ Partial Module DepositJournalLoader
                                 End If
                             End If
                         End If
-                    Case AppDefs.genmTaxProcFl.DenSoto, AppDefs.genmTaxProcFl.DenMeisaiSoto '伝票単位／内訳単位-外税基準
-                        If PI_ZeidenFl = AppDefs.genmZeidenFl.ZeiLine Then
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto '伝票単位／内訳単位-外税基準
+                        If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                             rtn = "2" '内税
                         Else
                             If PI_IsGyakuSiwake = True Then
@@ -692,7 +692,7 @@ Partial Module DepositJournalLoader
                                 rtn = "1" '外税/非課税/不課税
                             End If
                         End If
-                    Case AppDefs.genmTaxProcFl.DenUti '伝票単位／内訳単位-内税基準
+                    Case FKDef.genmTaxProcFl.DenUti '伝票単位／内訳単位-内税基準
                         If PI_IsGyakuSiwake = True Then
                             rtn = "2" '内税
                         Else
@@ -706,7 +706,7 @@ Partial Module DepositJournalLoader
                         End If
                 End Select
             Case Else
-                If PI_ZeidenFl = AppDefs.genmZeidenFl.ZeiLine Then
+                If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                     rtn = "2" '内税
                 Else
                     If PI_IsGyakuSiwake = True Then

@@ -137,7 +137,7 @@ Partial Module DepositJournalLoader
 
             If g_nUriTenkiKbn <> genmTenkiKbn.OFF Then
                 For i As Integer = 1 To g_UriSiwake.Length - 1
-                    If AppGlobals.FK01_CalcKessanYmd(g_UriSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
+                    If FK01.FK01_CalcKessanYmd(g_UriSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_UriSiwake(i).DENPYO_YMD & "）"
                         Exit Try
                     End If
@@ -159,7 +159,7 @@ Partial Module DepositJournalLoader
 
             If g_nNykTenkiKbn <> genmTenkiKbn.OFF Then
                 For i As Integer = 1 To g_NykSiwake.Length - 1
-                    If AppGlobals.FK01_CalcKessanYmd(g_NykSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
+                    If FK01.FK01_CalcKessanYmd(g_NykSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_NykSiwake(i).DENPYO_YMD & "）"
                         Exit Try
                     End If
@@ -179,7 +179,7 @@ Partial Module DepositJournalLoader
 
             If g_nSirTenkiKbn <> genmTenkiKbn.OFF Then
                 For i As Integer = 1 To g_SirSiwake.Length - 1
-                    If AppGlobals.FK01_CalcKessanYmd(g_SirSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
+                    If FK01.FK01_CalcKessanYmd(g_SirSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_SirSiwake(i).DENPYO_YMD & "）"
                         Exit Try
                     End If
@@ -199,7 +199,7 @@ Partial Module DepositJournalLoader
 
             If g_nShaTenkiKbn <> genmTenkiKbn.OFF Then
                 For i As Integer = 1 To g_ShaSiwake.Length - 1
-                    If AppGlobals.FK01_CalcKessanYmd(g_ShaSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
+                    If FK01.FK01_CalcKessanYmd(g_ShaSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_ShaSiwake(i).DENPYO_YMD & "）"
                         Exit Try
                     End If
@@ -274,7 +274,7 @@ Partial Module DepositJournalLoader
                         Dim strFile As String = ""
                         Dim leng As Integer = 0
 
-                        If PathUtility.Com05_PathSeparate(g_sSiwakeTxt_FullPath, strPath, strFile) <> 0 Then
+                        If Com05.Com05_PathSeparate(g_sSiwakeTxt_FullPath, strPath, strFile) <> 0 Then
                             PO_ErrMsg = "フルパス文字列の分割に失敗しました。" & vbCrLf & "（フルパス＝" & g_sSiwakeTxt_FullPath & "）"
                         End If
 
@@ -289,7 +289,7 @@ Partial Module DepositJournalLoader
                         Else
                             ' The Right(...) part keeps the dot together with the extension, so
                             ' the suffix goes just before it.
-                            Call PathUtility.Com05_PathBuild(strPath, Left(strFile, leng - 1) & "_" & PO_KessanIdx & Right(strFile, strFile.Length - leng + 1), g_SiwakeByKessan(PO_KessanIdx).FullPath)
+                            Call Com05.Com05_PathBuild(strPath, Left(strFile, leng - 1) & "_" & PO_KessanIdx & Right(strFile, strFile.Length - leng + 1), g_SiwakeByKessan(PO_KessanIdx).FullPath)
                         End If
 
                     End If
@@ -313,7 +313,7 @@ Partial Module DepositJournalLoader
     ''' row has DATA_KBN 0, TENSO_FL 0 or 2, and KEIJO_FL 1. Returns -255 when the update fails,
     ''' with a separate message for a lock.
     ''' </summary>
-    Private Function Update_D11_URI_HD_All(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_D11_URI_HD_All(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         Dim lErr As Integer = -255
 
 
@@ -331,17 +331,17 @@ Partial Module DepositJournalLoader
             strSql = strSql & " INNER JOIN WF23_SIWAKE_URI AS SW ON "
             ' Single quotes in the company code are doubled so the literal stays well formed
             ' inside the SQL text.
-            strSql = strSql & "  (UH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSql = strSql & "  (UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSql = strSql & "   UH.DATA_NO = SW.DATA_NO AND "
             strSql = strSql & "   UH.MNT_YMD = SW.MNT_YMD) "
             strSql = strSql & "WHERE"
             strSql = strSql & " SW.DATA_KBN = 0 AND "
             strSql = strSql & " SW.TENSO_FL IN (0, 2) AND "
             strSql = strSql & " SW.KEIJO_FL = 1 AND "
-            strSql = strSql & " UH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSql = strSql & " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            Select Case AppGlobals.gcnnMain.RunSql(strSql, rtn)
-                Case CommonDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSql, rtn)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + "(売上データヘッダ)"
                     Exit Try
 
@@ -368,7 +368,7 @@ Partial Module DepositJournalLoader
     ''' History rows are joined by DATA_NO alone, with no MNT_YMD or DATA_KBN condition. Every
     ''' history row carrying a selected voucher number is therefore marked.
     ''' </summary>
-    Private Function Update_DR11_URI_HD_LOG_All(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_DR11_URI_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         Dim lErr As Integer = -255
 
 
@@ -384,15 +384,15 @@ Partial Module DepositJournalLoader
             strSql = strSql & "FROM "
             strSql = strSql & " DR11_URI_HD_LOG AS UHL "
             strSql = strSql & " INNER JOIN WF23_SIWAKE_URI AS SW ON "
-            strSql = strSql & "  (UHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSql = strSql & "  (UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSql = strSql & "   UHL.DATA_NO = SW.DATA_NO) "
             strSql = strSql & "WHERE "
             strSql = strSql & " SW.TENSO_FL IN (0, 2) AND "
             strSql = strSql & " SW.KEIJO_FL = 1 AND "
-            strSql = strSql & " UHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSql = strSql & " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            Select Case AppGlobals.gcnnMain.RunSql(strSql, rtn)
-                Case CommonDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSql, rtn)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + "(売上履歴データヘッダ)"
                     Exit Try
 
@@ -418,7 +418,7 @@ Partial Module DepositJournalLoader
     ''' Resets sales headers to not transferred (TENSO_FL = 0) where the work row has TENSO_FL 2 and
     ''' KEIJO_FL 0. This is the reverse case of Update_D11_URI_HD_All.
     ''' </summary>
-    Private Function Update_D11_URI_HD_All_Off(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_D11_URI_HD_All_Off(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         Dim lErr As Integer = -255
 
 
@@ -434,17 +434,17 @@ Partial Module DepositJournalLoader
             strSql = strSql & "FROM "
             strSql = strSql & " D11_URI_HD AS UH "
             strSql = strSql & " INNER JOIN WF23_SIWAKE_URI AS SW ON "
-            strSql = strSql & "  (UH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSql = strSql & "  (UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSql = strSql & "   UH.DATA_NO = SW.DATA_NO AND "
             strSql = strSql & "   UH.MNT_YMD = SW.MNT_YMD) "
             strSql = strSql & "WHERE"
             strSql = strSql & " SW.DATA_KBN = 0 AND "
             strSql = strSql & " SW.TENSO_FL = 2 AND "
             strSql = strSql & " SW.KEIJO_FL = 0 AND "
-            strSql = strSql & " UH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSql = strSql & " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            Select Case AppGlobals.gcnnMain.RunSql(strSql, rtn)
-                Case CommonDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSql, rtn)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + "(売上データヘッダ)"
                     Exit Try
 
@@ -470,7 +470,7 @@ Partial Module DepositJournalLoader
     ''' Same marking as for sales headers, but receipts have no KEIJO_FL condition. Every DATA_KBN 0
     ''' work row with TENSO_FL 0 or 2 is marked.
     ''' </summary>
-    Private Function Update_D71_NYUKN_HD_All(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_D71_NYUKN_HD_All(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         Dim lErr As Integer = -255
 
 
@@ -486,16 +486,16 @@ Partial Module DepositJournalLoader
             strSql = strSql & "FROM "
             strSql = strSql & " D71_NYUKN_HD AS NH "
             strSql = strSql & " INNER JOIN WF23_SIWAKE_NYK AS SW ON "
-            strSql = strSql & "  (NH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSql = strSql & "  (NH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSql = strSql & "   NH.DATA_NO = SW.DATA_NO AND "
             strSql = strSql & "   NH.MNT_YMD = SW.MNT_YMD) "
             strSql = strSql & "WHERE"
             strSql = strSql & " SW.DATA_KBN = 0 AND "
             strSql = strSql & " SW.TENSO_FL IN (0, 2) AND "
-            strSql = strSql & " NH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSql = strSql & " NH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            Select Case AppGlobals.gcnnMain.RunSql(strSql, rtn)
-                Case CommonDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSql, rtn)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + "(入金データヘッダ)"
                     Exit Try
 
@@ -521,7 +521,7 @@ Partial Module DepositJournalLoader
     ''' <summary>
     ''' Receipt history is matched by DATA_NO alone, and neither DATA_KBN nor KEIJO_FL is checked.
     ''' </summary>
-    Private Function Update_DR71_NYUKN_HD_LOG_All(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_DR71_NYUKN_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         Dim lErr As Integer = -255
 
 
@@ -537,14 +537,14 @@ Partial Module DepositJournalLoader
             strSql = strSql & "FROM "
             strSql = strSql & " DR71_NYUKN_HD_LOG AS NHL "
             strSql = strSql & " INNER JOIN WF23_SIWAKE_NYK AS SW ON "
-            strSql = strSql & "  (NHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSql = strSql & "  (NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSql = strSql & "   NHL.DATA_NO = SW.DATA_NO) "
             strSql = strSql & "WHERE "
             strSql = strSql & " SW.TENSO_FL IN (0, 2) AND "
-            strSql = strSql & " NHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSql = strSql & " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            Select Case AppGlobals.gcnnMain.RunSql(strSql, rtn)
-                Case CommonDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSql, rtn)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + "(入金履歴データヘッダ)"
                     Exit Try
 
@@ -570,7 +570,7 @@ Partial Module DepositJournalLoader
     ''' Purchase headers follow the same rule as sales headers: DATA_KBN 0, TENSO_FL 0 or 2, and
     ''' KEIJO_FL 1.
     ''' </summary>
-    Private Function Update_D31_SIR_HD_All(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_D31_SIR_HD_All(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         Dim lErr As Integer = -255
 
         Try
@@ -585,17 +585,17 @@ Partial Module DepositJournalLoader
             strSql = strSql & "FROM "
             strSql = strSql & " D31_SIR_HD AS SH "
             strSql = strSql & " INNER JOIN WF23_SIWAKE_SIR AS SW ON "
-            strSql = strSql & "  (SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSql = strSql & "  (SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSql = strSql & "   SH.DATA_NO = SW.DATA_NO AND "
             strSql = strSql & "   SH.MNT_YMD = SW.MNT_YMD) "
             strSql = strSql & "WHERE"
             strSql = strSql & " SW.DATA_KBN = 0 AND "
             strSql = strSql & " SW.TENSO_FL IN (0, 2) AND "
             strSql = strSql & " SW.KEIJO_FL = 1 AND "
-            strSql = strSql & " SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSql = strSql & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            Select Case AppGlobals.gcnnMain.RunSql(strSql, rtn)
-                Case CommonDefinitions.Com01Err.LockErr
+            Select Case FK01.gcnnMain.RunSql(strSql, rtn)
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + "(仕入データヘッダ)"
                     Exit Try
 

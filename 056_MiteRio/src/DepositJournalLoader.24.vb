@@ -113,7 +113,7 @@ Partial Module DepositJournalLoader
         Public TORISK_CD As String
         Public TORISK_RM As String
 
-        Public TAX_PROC_FL As AppDefs.genmTaxProcFl       '消費税処理
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl       '消費税処理
         Public TOKSK_BUGYO_TORISK As String
         Public SIRSK_BUGYO_TORISK As String
         Public BUKA_BUGYO_BMN As String
@@ -153,12 +153,12 @@ Partial Module DepositJournalLoader
     ''' Only work rows with TENSO_FL Miten or TensoMizumi and KEIJO_FL Kanryou count. Returns 0 on
     ''' success and -255 on a lock, any other database error or an exception, with PO_ErrMsg set.
     ''' </summary>
-    Private Function Update_DR31_SIR_HD_LOG_All(ByRef PI_frmSyori As ProgressForm,
+    Private Function Update_DR31_SIR_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001,
                                                ByRef PO_ErrMsg As String) As Integer
 
         Update_DR31_SIR_HD_LOG_All = -255
 
-        Dim db_ans As CommonDefinitions.Com01Err
+        Dim db_ans As Com01Def.Com01Err
         Dim nRecCnt As Integer
         Dim strSQL As String
         Try
@@ -168,7 +168,7 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE DR31_SIR_HD_LOG "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & AppDefs.genmTensoFl.Miven & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miven & ", "
             ' CNTER is incremented on every row each of these statements updates.
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
@@ -177,24 +177,24 @@ Partial Module DepositJournalLoader
 
             strSQL = strSQL & " INNER JOIN WF23_SIWAKE_SIR AS SW ON "
             ' Single quotes are doubled so the company code stays one SQL string literal.
-            strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SHL.DATA_NO = SW.DATA_NO) "
 
             strSQL = strSQL & "WHERE "
             ' Enum members are concatenated into the SQL as their numeric values.
-            strSQL = strSQL & " SW.TENSO_FL IN (" & AppDefs.genmTensoFl.Miten & ", " & AppDefs.genmTensoFl.TensoMizumi & ") AND "
-            strSQL = strSQL & " SW.KEIJO_FL = " & AppDefs.genmKeijoFl.Kanryou & " AND "
-            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Miten & ", " & FKDef.genmTensoFl.TensoMizumi & ") AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Kanryou & " AND "
+            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            db_ans = AppGlobals.gcnnMain.RunSql(strSQL, nRecCnt)
+            db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
             Select Case db_ans
                 ' LockErr means the rows are held by another terminal or by this one, and it gets
                 ' its own message.
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(仕入履歴データヘッダ)"
                     Exit Function
 
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     'パスス
 
                 Case Else
@@ -230,12 +230,12 @@ Partial Module DepositJournalLoader
     ''' and MNT_YMD, so only the header revision named in the work table changes. Work rows must
     ''' have DATA_KBN Data, TENSO_FL TensoMizumi and KEIJO_FL genmKeijoFl.Miten.
     ''' </summary>
-    Private Function Update_D31_SIR_HD_All_Off(ByRef PI_frmSyori As ProgressForm,
+    Private Function Update_D31_SIR_HD_All_Off(ByRef PI_frmSyori As FRM_COM09_001,
                                                ByRef PO_ErrMsg As String) As Integer
 
         Update_D31_SIR_HD_All_Off = -255
 
-        Dim db_ans As CommonDefinitions.Com01Err
+        Dim db_ans As Com01Def.Com01Err
         Dim nRecCnt As Integer
         Dim strSQL As String
         Try
@@ -245,30 +245,30 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE D31_SIR_HD "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & AppDefs.genmTensoFl.Miten & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miten & ", "
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
             strSQL = strSQL & "FROM "
             strSQL = strSQL & " D31_SIR_HD AS SH "
 
             strSQL = strSQL & " INNER JOIN WF23_SIWAKE_SIR AS SW ON "
-            strSQL = strSQL & "  (SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "  (SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SH.DATA_NO = SW.DATA_NO AND "
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
 
             strSQL = strSQL & "WHERE"
-            strSQL = strSQL & " SW.DATA_KBN = " & AppDefs.genmDataKbn.Data & " AND "
-            strSQL = strSQL & " SW.TENSO_FL = " & AppDefs.genmTensoFl.TensoMizumi & " AND "
-            strSQL = strSQL & " SW.KEIJO_FL = " & AppDefs.genmKeijoFl.Miten & " AND "
-            strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmDataKbn.Data & " AND "
+            strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFl.TensoMizumi & " AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Miten & " AND "
+            strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            db_ans = AppGlobals.gcnnMain.RunSql(strSQL, nRecCnt)
+            db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
             Select Case db_ans
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(仕入データヘッダ)"
                     Exit Function
 
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     'パスス
 
                 Case Else
@@ -301,12 +301,12 @@ Partial Module DepositJournalLoader
     ''' purchase statements. None of these statements changes the WF23_ tables, so the rows each one
     ''' selects do not depend on the others running first.
     ''' </summary>
-    Private Function Update_D81_SHA_HD_All(ByRef PI_frmSyori As ProgressForm,
+    Private Function Update_D81_SHA_HD_All(ByRef PI_frmSyori As FRM_COM09_001,
                                                     ByRef PO_ErrMsg As String) As Integer
 
         Update_D81_SHA_HD_All = -255
 
-        Dim db_ans As CommonDefinitions.Com01Err
+        Dim db_ans As Com01Def.Com01Err
         Dim nRecCnt As Integer
         Dim strSQL As String
 
@@ -317,29 +317,29 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE D81_SHA_HD "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & AppDefs.genmTensoFl.Miven & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miven & ", "
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
             strSQL = strSQL & "FROM "
             strSQL = strSQL & " D81_SHA_HD AS SH "
 
             strSQL = strSQL & " INNER JOIN WF23_SIWAKE_SHA AS SW ON "
-            strSQL = strSQL & "  (SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "  (SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SH.DATA_NO = SW.DATA_NO AND "
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
 
             strSQL = strSQL & "WHERE"
-            strSQL = strSQL & " SW.DATA_KBN = " & AppDefs.genmDataKbn.Data & " AND "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & AppDefs.genmTensoFl.Miten & ", " & AppDefs.genmTensoFl.TensoMizumi & ") AND "
-            strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmDataKbn.Data & " AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Miten & ", " & FKDef.genmTensoFl.TensoMizumi & ") AND "
+            strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            db_ans = AppGlobals.gcnnMain.RunSql(strSQL, nRecCnt)
+            db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
             Select Case db_ans
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(支払データヘッダ)"
                     Exit Function
 
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     'パスス
 
                 Case Else
@@ -369,12 +369,12 @@ Partial Module DepositJournalLoader
     ''' Payment-history rows are matched on DATA_NO only, so every history row of a listed data
     ''' number is set to Miven. There is no DATA_KBN or KEIJO_FL condition.
     ''' </summary>
-    Private Function Update_DR81_SHA_HD_LOG_All(ByRef PI_frmSyori As ProgressForm,
+    Private Function Update_DR81_SHA_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001,
                                                         ByRef PO_ErrMsg As String) As Integer
 
         Update_DR81_SHA_HD_LOG_All = -255
 
-        Dim db_ans As CommonDefinitions.Com01Err
+        Dim db_ans As Com01Def.Com01Err
         Dim nRecCnt As Integer
         Dim strSQL As String
         Try
@@ -384,27 +384,27 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE DR81_SHA_HD_LOG "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & AppDefs.genmTensoFl.Miven & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miven & ", "
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
             strSQL = strSQL & "FROM "
             strSQL = strSQL & " DR81_SHA_HD_LOG AS SHL "
 
             strSQL = strSQL & " INNER JOIN WF23_SIWAKE_SHA AS SW ON "
-            strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "  (SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   SHL.DATA_NO = SW.DATA_NO) "
 
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & AppDefs.genmTensoFl.Miten & ", " & AppDefs.genmTensoFl.TensoMizumi & ") AND "
-            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Miten & ", " & FKDef.genmTensoFl.TensoMizumi & ") AND "
+            strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            db_ans = AppGlobals.gcnnMain.RunSql(strSQL, nRecCnt)
+            db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
             Select Case db_ans
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(支払履歴データヘッダ)"
                     Exit Function
 
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     'パスス
 
                 Case Else
@@ -435,13 +435,13 @@ Partial Module DepositJournalLoader
     ''' Records the settings of one export run, identified in the messages by company code and
     ''' PI_UpdateYmd. A run already recorded under the same key is reported as PrKeyErr.
     ''' </summary>
-    Public Function Insert_C33_KOUSIN(ByRef PI_frmSyori As ProgressForm,
+    Public Function Insert_C33_KOUSIN(ByRef PI_frmSyori As FRM_COM09_001,
                                             ByVal PI_UpdateYmd As String,
                                             ByRef PO_ErrMsg As String) As Integer
 
         Insert_C33_KOUSIN = -255
 
-        Dim db_ans As CommonDefinitions.Com01Err
+        Dim db_ans As Com01Def.Com01Err
         Dim nRecCnt As Integer
         Dim strSQL As String
 
@@ -469,7 +469,7 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & " TEKIYOU_SIR, "
             strSQL = strSQL & " TEKIYOU_SHA "
             strSQL = strSQL & ") VALUES ("
-            strSQL = strSQL & " '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "', "
+            strSQL = strSQL & " '" & Replace(FK01.gstrKaiCd, "'", "''") & "', "
             strSQL = strSQL & " '" & Replace(PI_UpdateYmd, "'", "''") & "', "
             strSQL = strSQL & " " & g_nOutKbn & ", "
             strSQL = strSQL & " " & g_nSyutuKjn & ", "
@@ -479,7 +479,7 @@ Partial Module DepositJournalLoader
                 strSQL = strSQL & " '" & Replace(VoucherDateFrom, "'", "''") & "', "
                 strSQL = strSQL & " '" & Replace(VoucherDateTo, "'", "''") & "', "
             Else
-                strSQL = strSQL & " '" & Replace(DateConverter.Com06_DDto99(VoucherDateFrom), "'", "''") & "', "
+                strSQL = strSQL & " '" & Replace(Com06.Com06_DDto99(VoucherDateFrom), "'", "''") & "', "
                 strSQL = strSQL & " '', "
             End If
             strSQL = strSQL & " " & g_nUriTenkiKbn & ", "
@@ -498,24 +498,24 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & " " & PaymentSummaryKind & " "
             strSQL = strSQL & ") "
 
-            db_ans = AppGlobals.gcnnMain.RunSql(strSQL, nRecCnt)
+            db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
             Select Case db_ans
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" &
-                                vbCrLf & "(仕訳作成更新履歴　会社コード[" & AppGlobals.gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
+                                vbCrLf & "(仕訳作成更新履歴　会社コード[" & FK01.gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
                     Exit Function
 
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" &
-                                vbCrLf & "(仕訳作成更新履歴　会社コード[" & AppGlobals.gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
+                                vbCrLf & "(仕訳作成更新履歴　会社コード[" & FK01.gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
                     Exit Function
 
-                Case CommonDefinitions.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     'パスス
 
                 Case Else
                     PO_ErrMsg = "仕訳作成更新履歴の追加に失敗しました。" &
-                                vbCrLf & "(仕訳作成更新履歴　会社コード[" & AppGlobals.gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
+                                vbCrLf & "(仕訳作成更新履歴　会社コード[" & FK01.gstrKaiCd & "]　処理日時[" & PI_UpdateYmd & "])"
                     Exit Function
 
             End Select
@@ -545,7 +545,7 @@ Partial Module DepositJournalLoader
     ''' Writes each closing date's journal lines to that date's own file, with the header row first
     ''' when PI_NeedTxtHeader is True.
     ''' </summary>
-    Private Function MakeSiwakeTxt(ByRef PI_frmSyori As ProgressForm,
+    Private Function MakeSiwakeTxt(ByRef PI_frmSyori As FRM_COM09_001,
                                                 ByVal PI_SyoriTime As String,
                                                 ByVal PI_NeedTxtHeader As Boolean,
                                                 ByRef PO_ErrMsg As String) As Integer
@@ -743,21 +743,21 @@ Partial Module DepositJournalLoader
             '紐付区分
             PO_OneLine = PO_OneLine & "," & 1
             '入力部課コード
-            PO_OneLine = PO_OneLine & "," & Space(AppGlobals.gunyBUGYO_I_KETA_BMN_CD)
+            PO_OneLine = PO_OneLine & "," & Space(FK01.gunyBUGYO_I_KETA_BMN_CD)
             '日付
-            PO_OneLine = PO_OneLine & "," & DateConverter.ToYMDFormat(PI_SiwakeRec.DENPYO_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD)
+            PO_OneLine = PO_OneLine & "," & Com06.ToYMDFormat(PI_SiwakeRec.DENPYO_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             '勘定科目指定区分
             PO_OneLine = PO_OneLine & "," & 0
             '入力伝票コード
-            PO_OneLine = PO_OneLine & "," & DateConverter.Com06_StrCut(Trim(PI_SiwakeRec.DENPYO_NO), AppGlobals.gunyBUGYO_I_KETA_DEN_NO, "R", True)
+            PO_OneLine = PO_OneLine & "," & Com06.Com06_StrCut(Trim(PI_SiwakeRec.DENPYO_NO), FK01.gunyBUGYO_I_KETA_DEN_NO, "R", True)
             '貸借消費税区分
             PO_OneLine = PO_OneLine & "," & 0
             '借方部課コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_BMN.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_BMN_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_BMN.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_BMN_CD)
             '借方勘定科目コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_KMK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_KMK_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_KMK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_KMK_CD)
             '借方補助科目コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_HJO.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_HJO_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_HJO.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_HJO_CD)
             '借方税区分
             PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_ZEIKBN
             '借方税種別
@@ -771,17 +771,17 @@ Partial Module DepositJournalLoader
             '借方消費税選択
             PO_OneLine = PO_OneLine & "," & Space(1)
             '借方取引先コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_TORISK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_TORSK_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_TORISK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_TORSK_CD)
             '借方金額
             PO_OneLine = PO_OneLine & "," & CStr(PI_SiwakeRec.KARI_GAK).PadLeft(13)
             '借方消費税額
             PO_OneLine = PO_OneLine & "," & CStr(PI_SiwakeRec.KARI_ZEI).PadLeft(13)
             '貸方部課コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_BMN.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_BMN_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_BMN.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_BMN_CD)
             '貸方勘定科目コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_KMK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_KMK_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_KMK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_KMK_CD)
             '貸方補助科目コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_HJO.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_HJO_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_HJO.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_HJO_CD)
             '貸方税区分
             PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_ZEIKBN
             '貸方税種別
@@ -795,7 +795,7 @@ Partial Module DepositJournalLoader
             '貸方消費税選択
             PO_OneLine = PO_OneLine & "," & Space(1)
             '貸方取引先コード
-            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_TORISK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_TORSK_CD)
+            PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_TORISK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_TORSK_CD)
             '貸方金額
             PO_OneLine = PO_OneLine & "," & CStr(PI_SiwakeRec.KASI_GAK).PadLeft(13)
             '貸方消費税額

@@ -10,7 +10,7 @@ Partial Module DepositJournalLoader
     '''<param name="PO_ErrMsg">エラー発生時のエラーメッセージ</param>
     '''<returns>0:OK -255〜:Err</returns>
     Private Function MakeWkData_Sha( _
-        ByRef PI_frmSyori As ProgressForm, _
+        ByRef PI_frmSyori As FRM_COM09_001, _
         ByRef PO_ErrMsg As String) As Integer
 
         ' The result stays -255 unless every phase finishes. Each GoTo to the error label, and
@@ -20,7 +20,7 @@ Partial Module DepositJournalLoader
         Dim nRtn As Integer
         Dim nRet As Integer
 
-        Dim udtSQL As CommonDefinitions.Com01Err
+        Dim udtSQL As Com01Def.Com01Err
 
         Dim sSQL As String
 
@@ -52,7 +52,7 @@ Partial Module DepositJournalLoader
             PI_frmSyori.ShowProgress(m_Step_MakeWk.StepNo, m_Step_MakeWk.PbrVal, m_Step_MakeWk.PbrMax)
 
             '赤黒転記を付あり選択の場合
-            If g_nOutKbn = genmOutKbn.Mi And AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Mi And FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '仕訳データを作成していく・・・
                 '②修正/削除分
 
@@ -74,11 +74,11 @@ Partial Module DepositJournalLoader
 
                 '支払IDを取得
                 DtSetSiwake_Sha = New DataSet
-                udtSQL = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, DtSetSiwake_Sha, "")
+                udtSQL = FK01.gcnnMain.ExecuteAdapter(sSQL, DtSetSiwake_Sha, "")
                 Select Case udtSQL
                     ' Inv means zero rows. It is treated as success, and the loop below simply
                     ' does not run.
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '支払の読込み成功又はゼロ件
                     Case Else
                         '読込失敗
@@ -146,13 +146,13 @@ Partial Module DepositJournalLoader
                 ' Unlike the query in step ②, this one is limited to the current company.
                 sSQL = sSQL & " SHL.LOG_FL = " & 4 & " AND "
                 sSQL = sSQL & " SHL.TENSO_FL = " & 2 & " AND "
-                sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+                sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                 '支払データNoを取得
                 DtSetSHLog = New DataSet
-                udtSQL = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, DtSetSHLog, "")
+                udtSQL = FK01.gcnnMain.ExecuteAdapter(sSQL, DtSetSHLog, "")
                 Select Case udtSQL
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         '支払履歴の読込み成功又はゼロ件
                     Case Else
                         'エラー時
@@ -253,7 +253,7 @@ MakeWkData_Sha_Exit:
         ' failure or exception.
         Seek_DR11_URI_HD_LOG = -255
 
-        Dim udtSQL As CommonDefinitions.Com01Err
+        Dim udtSQL As Com01Def.Com01Err
         Dim sSQL As String
         Dim DtSet As DataSet = Nothing
 
@@ -278,17 +278,17 @@ MakeWkData_Sha_Exit:
             ' The sales and purchase lookups also require KEIJO_FL 1; the deposit and payment
             ' lookups do not.
             sSQL = sSQL & " UHL.KEIJO_FL = " & 1 & " AND "
-            sSQL = sSQL & " UHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             sSQL = sSQL & "ORDER BY "
             sSQL = sSQL & " UHL.MNT_YMD DESC "
 
             DtSet = New DataSet
-            udtSQL = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
+            udtSQL = FK01.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
             Select Case udtSQL
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '売上ヘッダの読込成功
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'エラー時
                     '売上ヘッダはデータがある前提
                     Seek_DR11_URI_HD_LOG = 15
@@ -347,7 +347,7 @@ Seek_DR11_URI_HD_LOG_Exit:
         ' Same contract as Seek_DR11_URI_HD_LOG, but without the KEIJO_FL condition.
         Seek_DR71_NYUKN_HD_LOG = -255
 
-        Dim udtSQL As CommonDefinitions.Com01Err
+        Dim udtSQL As Com01Def.Com01Err
         Dim sSQL As String
         Dim DtSet As DataSet = Nothing
 
@@ -363,17 +363,17 @@ Seek_DR11_URI_HD_LOG_Exit:
             sSQL = sSQL & "WHERE "
             sSQL = sSQL & " NHL.DATA_NO = " & PI_DataNo & " AND "
             sSQL = sSQL & " NHL.TENSO_FL = " & 1 & " AND "
-            sSQL = sSQL & " NHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             sSQL = sSQL & "ORDER BY "
             sSQL = sSQL & " NHL.MNT_YMD DESC "
 
             DtSet = New DataSet
-            udtSQL = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
+            udtSQL = FK01.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
             Select Case udtSQL
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '入金ヘッダの読込成功
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'エラー時
                     '入金ヘッダはデータがある前提
                     Seek_DR71_NYUKN_HD_LOG = 15
@@ -427,7 +427,7 @@ Seek_DR71_NYUKN_HD_LOG_Exit:
         ' Same contract as Seek_DR11_URI_HD_LOG, including the KEIJO_FL 1 condition.
         Seek_DR31_SIR_HD_LOG = -255
 
-        Dim udtSQL As CommonDefinitions.Com01Err
+        Dim udtSQL As Com01Def.Com01Err
         Dim sSQL As String
         Dim DtSet As DataSet = Nothing
 
@@ -444,17 +444,17 @@ Seek_DR71_NYUKN_HD_LOG_Exit:
             sSQL = sSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "
             sSQL = sSQL & " SHL.TENSO_FL = " & 1 & " AND "
             sSQL = sSQL & " SHL.KEIJO_FL = " & 1 & " AND "
-            sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             sSQL = sSQL & "ORDER BY "
             sSQL = sSQL & " SHL.MNT_YMD DESC "
 
             DtSet = New DataSet
-            udtSQL = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
+            udtSQL = FK01.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
             Select Case udtSQL
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '仕入ヘッダの読込成功
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'エラー時
                     '仕入ヘッダはデータがある前提
                     Seek_DR31_SIR_HD_LOG = 15
@@ -509,7 +509,7 @@ Seek_DR31_SIR_HD_LOG_Exit:
         ' nonzero result.
         Seek_DR81_SHA_HD_LOG = -255
 
-        Dim udtSQL As CommonDefinitions.Com01Err
+        Dim udtSQL As Com01Def.Com01Err
         Dim sSQL As String
         Dim DtSet As DataSet = Nothing
 
@@ -525,17 +525,17 @@ Seek_DR31_SIR_HD_LOG_Exit:
             sSQL = sSQL & "WHERE "
             sSQL = sSQL & " SHL.DATA_NO = " & PI_DataNo & " AND "
             sSQL = sSQL & " SHL.TENSO_FL = " & 1 & " AND "
-            sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             sSQL = sSQL & "ORDER BY "
             sSQL = sSQL & " SHL.MNT_YMD DESC "
 
             DtSet = New DataSet
-            udtSQL = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
+            udtSQL = FK01.gcnnMain.ExecuteAdapter(sSQL, DtSet, "")
             Select Case udtSQL
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '支払ヘッダの読込成功
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'エラー時
                     '支払ヘッダはデータがある前提
                     Seek_DR81_SHA_HD_LOG = 15
@@ -590,7 +590,7 @@ Seek_DR81_SHA_HD_LOG_Exit:
             '初期値設定
             PO_ErrMsg = ""
             Dim sSQL As String
-            Dim udtSQL As CommonDefinitions.Com01Err
+            Dim udtSQL As Com01Def.Com01Err
             Dim nRows As Integer
 
             'SQL文作成
@@ -709,7 +709,7 @@ Seek_DR81_SHA_HD_LOG_Exit:
                 sSQL = sSQL & " UH.KEIJO_FL = " & 1 & " AND "
             Else
                 '出力対象が未転記分の場合
-                If AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                     '赤黒転記を付ありを選択している場合
                     sSQL = sSQL & " ("
                     sSQL = sSQL & " ("
@@ -747,30 +747,30 @@ Seek_DR81_SHA_HD_LOG_Exit:
                     ' Closing-date mode matches one closing date, taken from VoucherDateFrom
                     ' after Com06_DDto99. VoucherDateTo is not used, and a blank value applies
                     ' no date filter at all.
-                    sSQL = sSQL & " UH.SIME_YMD = '" & Replace(DateConverter.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
+                    sSQL = sSQL & " UH.SIME_YMD = '" & Replace(Com06.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
                 End If
             End If
 
             '転記区分
             sSQL = sSQL & " BSM.TENKI_KBN = " & g_nUriTenkiKbn & " AND "
 
-            sSQL = sSQL & " UH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
-            udtSQL = AppGlobals.gcnnMain.RunSql(sSQL, nRows)
+            udtSQL = FK01.gcnnMain.RunSql(sSQL, nRows)
             Select Case udtSQL
                 ' A key already present in the work table fails the whole statement, for
                 ' example when it runs again before the table is cleared.
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     'エラー時
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(奉行仕訳ワーク(売上))"
                     GoTo Insert_WF23_SIWAKE_URI_Kuro_Exit
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'エラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(奉行仕訳ワーク(売上))"
                     GoTo Insert_WF23_SIWAKE_URI_Kuro_Exit
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '成功
                 Case Else
                     'エラー時

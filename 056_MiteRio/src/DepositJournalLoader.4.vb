@@ -169,7 +169,7 @@ Partial Module DepositJournalLoader
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" + vbCrLf +
                             "(奉行仕訳ワーク(売上))"
                 GoTo ProcErrRtn
-            ElseIf udt_Com01Err <> Com01Err.None Then   '問題があればこれ以上処理を続けられない
+            ElseIf udt_Com01Err <> Com01Err.Ok Then   '問題があればこれ以上処理を続けられない
                 PO_ErrMsg = "奉行仕訳ワーク(売上)の追加に失敗しました。"
                 GoTo ProcErrRtn
             End If
@@ -347,7 +347,7 @@ ProcErrRtn:
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" + vbCrLf +
                             "(奉行仕訳ワーク(入金))"
                 GoTo ProcErrRtn
-            ElseIf udt_Com01Err <> Com01Err.None Then   '問題があればこれ以上処理を続けられない
+            ElseIf udt_Com01Err <> Com01Err.Ok Then   '問題があればこれ以上処理を続けられない
                 PO_ErrMsg = "奉行仕訳ワーク(入金)の追加に失敗しました。"
                 GoTo ProcErrRtn
             End If
@@ -530,7 +530,7 @@ ProcErrRtn:
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" + vbCrLf +
                             "(奉行仕訳ワーク(入金))"
                 GoTo ProcErrRtn
-            ElseIf udt_Com01Err <> Com01Err.None Then   '問題があればこれ以上処理を続けられない
+            ElseIf udt_Com01Err <> Com01Err.Ok Then   '問題があればこれ以上処理を続けられない
                 PO_ErrMsg = "奉行仕訳ワーク(入金)の追加に失敗しました。"
                 GoTo ProcErrRtn
             End If

@@ -26,7 +26,7 @@ Partial Module DepositJournalLoader
         Try
             PO_ErrMsg = ""
 
-            Dim iRet As CommonDefinitions.Com01Err
+            Dim iRet As Com01Def.Com01Err
 
             '------------------------------
             '追加処理（INSERT）
@@ -182,7 +182,7 @@ Partial Module DepositJournalLoader
             If g_nOutKbn = genmOutKbn.Sumi Then
                 sSQL = sSQL & " SH.TENSO_FL = " & 1 & " AND "
                 sSQL = sSQL & " SH.KEIJO_FL = " & 1 & " AND "
-            ElseIf AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            ElseIf FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 ' Here two flag combinations are picked together: TENSO_FL other than 1 with
                 ' KEIJO_FL 1, or TENSO_FL 2 with KEIJO_FL 0. The outer parentheses keep the OR
                 ' inside the AND chain; without them the remaining filters would apply to only one
@@ -217,23 +217,23 @@ Partial Module DepositJournalLoader
                 End If
             Else
                 If VoucherDateFrom.Trim <> "" Then
-                    sSQL = sSQL & " SH.SIME_YMD = '" & Replace(DateConverter.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
+                    sSQL = sSQL & " SH.SIME_YMD = '" & Replace(Com06.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
                 End If
             End If
             ' g_nSirTenkiKbn is concatenated as its numeric value and selects which C83_BUGYO rows
             ' apply to purchases. Payments use g_nShaTenkiKbn instead.
             sSQL = sSQL & " BSM.TENKI_KBN = " & g_nSirTenkiKbn & " AND "
-            sSQL = sSQL & " SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             'SQL実行
 
-            iRet = AppGlobals.gcnnMain.RunSql(sSQL, 0)
+            iRet = FK01.gcnnMain.RunSql(sSQL, 0)
 
             ' The whole copy is one INSERT ... SELECT. PrKeyErr and LockErr get their own
             ' messages, and any other non-zero result gets a generic one.
-            If iRet = CommonDefinitions.Com01Err.PrKeyErr Then
+            If iRet = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine & "(奉行仕訳ワーク(仕入))"
-            ElseIf iRet = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf iRet = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine & "(奉行仕訳ワーク(仕入))"
             ElseIf iRet <> 0 Then
                 PO_ErrMsg = "奉行仕訳ワーク(仕入)の追加に失敗しました。"
@@ -276,7 +276,7 @@ Partial Module DepositJournalLoader
         Try
             PO_ErrMsg = ""
 
-            Dim iRet As CommonDefinitions.Com01Err
+            Dim iRet As Com01Def.Com01Err
 
             '------------------------------
             '追加処理（INSERT）
@@ -426,15 +426,15 @@ Partial Module DepositJournalLoader
             ' is copied.
             sSQL = sSQL & " SHL.MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "' AND "
             sSQL = sSQL & " BSM.TENKI_KBN = " & g_nSirTenkiKbn & " AND "
-            sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             'SQL実行
 
-            iRet = AppGlobals.gcnnMain.RunSql(sSQL, 0)
+            iRet = FK01.gcnnMain.RunSql(sSQL, 0)
 
-            If iRet = CommonDefinitions.Com01Err.PrKeyErr Then
+            If iRet = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine & "(奉行仕訳ワーク(仕入))"
-            ElseIf iRet = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf iRet = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine & "(奉行仕訳ワーク(仕入))"
             ElseIf iRet <> 0 Then
                 PO_ErrMsg = "奉行仕訳ワーク(仕入)の追加に失敗しました。"
@@ -468,7 +468,7 @@ Partial Module DepositJournalLoader
         Try
             PO_ErrMsg = ""
 
-            Dim iRet As CommonDefinitions.Com01Err
+            Dim iRet As Com01Def.Com01Err
 
             '------------------------------
             '追加処理（INSERT）
@@ -597,19 +597,19 @@ Partial Module DepositJournalLoader
                 End If
             Else
                 If VoucherDateFrom.Trim <> "" Then
-                    sSQL = sSQL & " SH.SIME_YMD = '" & Replace(DateConverter.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
+                    sSQL = sSQL & " SH.SIME_YMD = '" & Replace(Com06.Com06_DDto99(VoucherDateFrom), "'", "''") & "' AND "
                 End If
             End If
             sSQL = sSQL & " BSM.TENKI_KBN = " & g_nShaTenkiKbn & " AND "
-            sSQL = sSQL & " SH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             'SQL実行
 
-            iRet = AppGlobals.gcnnMain.RunSql(sSQL, 0)
+            iRet = FK01.gcnnMain.RunSql(sSQL, 0)
 
-            If iRet = CommonDefinitions.Com01Err.PrKeyErr Then
+            If iRet = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine & "(奉行仕訳ワーク(支払))"
-            ElseIf iRet = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf iRet = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine & "(奉行仕訳ワーク(支払))"
             ElseIf iRet <> 0 Then
                 PO_ErrMsg = "奉行仕訳ワーク(支払)の追加に失敗しました。"

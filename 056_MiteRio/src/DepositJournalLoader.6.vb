@@ -32,7 +32,7 @@ Partial Module DepositJournalLoader
         Try
             PO_ErrMsg = ""
 
-            Dim iRet As CommonDefinitions.Com01Err
+            Dim iRet As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = sSql & "INSERT INTO WF23_SIWAKE_SHA ("       '-- 集計ワーク(支払)
@@ -168,15 +168,15 @@ Partial Module DepositJournalLoader
             ' Key and lock conflicts get their own messages so the user can tell them apart from
             ' other failures.
             Select Case iRet
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf
                     PO_ErrMsg = PO_ErrMsg & "(奉行仕訳ワーク(支払))"
                     Exit Try
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf
                     PO_ErrMsg = PO_ErrMsg & "(奉行仕訳ワーク(支払))"
                     Exit Try
-                Case CommonDefinitions.Com01Err.NORMAL
+                Case Com01Def.Com01Err.NORMAL
                 Case Else
                     PO_ErrMsg = "奉行仕訳ワーク(支払)の追加に失敗しました。"
                     Exit Try
@@ -199,7 +199,7 @@ Partial Module DepositJournalLoader
     '*  Prcｸﾞﾙｰﾌﾟ :
     '*  説明      :
     '**************************************************************************************/
-    Private Function UpdateWkData_Uri(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function UpdateWkData_Uri(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
 
         ' Stays -255 if any step fails. The failing update fills PO_ErrMsg through the ByRef
         ' argument, and progress is not advanced for that step.
@@ -319,7 +319,7 @@ Partial Module DepositJournalLoader
     '*  Prcｸﾞﾙｰﾌﾟ :
     '*  説明      :
     '**************************************************************************************/
-    Private Function UpdateWkData_Sir(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function UpdateWkData_Sir(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
 
         ' Stays -255 if any step fails. PO_ErrMsg is filled by the failing update, and later steps
         ' are skipped.

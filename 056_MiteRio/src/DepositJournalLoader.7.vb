@@ -31,11 +31,11 @@ Partial Module DepositJournalLoader
             sbSql.AppendLine(" C83.KAISYA_CD = '" & gstrKaiCd.Replace("'", "''") & "' ")
             dsData = New DataSet
 
-            Dim enErr As CommonDefinitions.Com01Err = gcnnMain.ExecuteAdapter(sbSql.ToString(), dsData, "")
+            Dim enErr As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(sbSql.ToString(), dsData, "")
             Select Case enErr
                 ' An Inv result is not an error by itself. The blank check below decides
                 ' whether the setting exists.
-                Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     For ii As Integer = 0 To dsData.Tables(0).Rows.Count - 1
                         Dim row As DataRow = dsData.Tables(0).Rows(ii)
                         ' Both codes take their account from KASI_KMK: 110 fills the credit
@@ -79,11 +79,11 @@ PROC_EXIT:
     ''' *_Sql arguments are spliced in as raw SQL expressions. They may refer to other columns
     ''' of the row and must be valid SQL. Returns 0, or -255 with PO_ErrMsg set.
     ''' </summary>
-    Private Function Update_WF23_SIWAKE_URI(ByVal PI_TaxProcFl As AppDefs.genmTaxProcFl, ByVal PI_ZeidenFl As AppDefs.genmZeidenFl, ByVal PI_KariGak_Sql As String, ByVal PI_KariZei_Sql As String, ByVal PI_KasiGak_Sql As String, ByVal PI_KasiZei_Sql As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_WF23_SIWAKE_URI(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, ByVal PI_ZeidenFl As FKDef.genmZeidenFl, ByVal PI_KariGak_Sql As String, ByVal PI_KariZei_Sql As String, ByVal PI_KasiGak_Sql As String, ByVal PI_KasiZei_Sql As String, ByRef PO_ErrMsg As String) As Integer
         Update_WF23_SIWAKE_URI = -255
         Try
             PO_ErrMsg = ""
-            Dim enErr As CommonDefinitions.Com01Err
+            Dim enErr As Com01Def.Com01Err
             Dim strSql As String = ""
             strSql &= "UPDATE WF23_SIWAKE_URI "
             strSql &= "SET "
@@ -99,10 +99,10 @@ PROC_EXIT:
             Select Case enErr
                 ' A lock failure gets its own message so the user knows another session holds
                 ' the table.
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(奉行仕訳ワーク(売上)"
                     GoTo PROC_EXIT
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "奉行仕訳ワーク(売上)の更新に失敗しました。"
                     GoTo PROC_EXIT
@@ -120,11 +120,11 @@ PROC_EXIT:
     ''' <summary>
     ''' Same as the sales version but for the purchase work table. Keep the two in step.
     ''' </summary>
-    Private Function Update_WF23_SIWAKE_SIR(ByVal PI_TaxProcFl As AppDefs.genmTaxProcFl, ByVal PI_ZeidenFl As AppDefs.genmZeidenFl, ByVal PI_KariGak_Sql As String, ByVal PI_KariZei_Sql As String, ByVal PI_KasiGak_Sql As String, ByVal PI_KasiZei_Sql As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function Update_WF23_SIWAKE_SIR(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, ByVal PI_ZeidenFl As FKDef.genmZeidenFl, ByVal PI_KariGak_Sql As String, ByVal PI_KariZei_Sql As String, ByVal PI_KasiGak_Sql As String, ByVal PI_KasiZei_Sql As String, ByRef PO_ErrMsg As String) As Integer
         Update_WF23_SIWAKE_SIR = -255
         Try
             PO_ErrMsg = ""
-            Dim enErr As CommonDefinitions.Com01Err
+            Dim enErr As Com01Def.Com01Err
             Dim strSql As String = ""
             strSql &= "UPDATE WF23_SIWAKE_SIR "
             strSql &= "SET "
@@ -138,10 +138,10 @@ PROC_EXIT:
 
             enErr = gcnnMain.RunSql(strSql, 0)
             Select Case enErr
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(奉行仕訳ワーク(仕入)"
                     GoTo PROC_EXIT
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "奉行仕訳ワーク(仕入)の更新に失敗しました。"
                     GoTo PROC_EXIT
@@ -161,9 +161,9 @@ PROC_EXIT:
     ''' on success and -100 on cancel. It returns 15 when the read returns Inv, with no message
     ''' and nothing appended. Any other failure returns -255.
     ''' </summary>
-    Private Function ReadWkData_Uri_1_Denpyo(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Uri_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
         ReadWkData_Uri_1_Denpyo = -255
-        Dim enErr As CommonDefinitions.Com01Err
+        Dim enErr As Com01Def.Com01Err
         Dim strSql As String
         Dim dsData As DataSet = Nothing
         Dim intIdx As Integer
@@ -304,8 +304,8 @@ PROC_EXIT:
 
             dsData = New DataSet
             enErr = gcnnMain.ExecuteAdapter(strSql, dsData, "")
-            If enErr <> CommonDefinitions.Com01Err.Ok Then
-                If enErr = CommonDefinitions.Com01Err.Inv Then
+            If enErr <> Com01Def.Com01Err.Ok Then
+                If enErr = Com01Def.Com01Err.Inv Then
                     ReadWkData_Uri_1_Denpyo = 15
                     GoTo PROC_EXIT
                 End If
@@ -340,7 +340,7 @@ PROC_EXIT:
                     key.TEKI_NM2 = CStr(row("TEKI_NM2")).Trim
                     key.TORISK_CD = CStr(row("TOKSK_CD")).Trim
                     key.TORISK_RM = CStr(row("M32_TOKSK_RM")).Trim
-                    key.TAX_PROC_FL = CType(row("TAX_PROC_FL"), AppDefs.genmTaxProcFl)
+                    key.TAX_PROC_FL = CType(row("TAX_PROC_FL"), FKDef.genmTaxProcFl)
                     key.TOKSK_BUGYO_TORISK = CStr(row("M32_BUGYO_TORISK")).Trim
                     key.SIRSK_BUGYO_TORISK = ""
                     key.BUKA_BUGYO_BMN = CStr(row("M28_BUGYO_BMN")).Trim
@@ -398,8 +398,8 @@ PROC_EXIT:
                     .KARI_ZEIRIT = ""
                     ' Only the customer kind fills a partner code. Every other kind leaves it
                     ' blank.
-                    Select Case CType(row("C83_KARI_TORISK_KBN"), AppDefs.genmBubyoIToriskKbn)
-                        Case AppDefs.genmBubyoIToriskKbn.Toksk
+                    Select Case CType(row("C83_KARI_TORISK_KBN"), FKDef.genmBubyoIToriskKbn)
+                        Case FKDef.genmBubyoIToriskKbn.Toksk
                             .KARI_TORISK = key.TOKSK_BUGYO_TORISK
                         Case Else
                             .KARI_TORISK = ""
@@ -414,7 +414,7 @@ PROC_EXIT:
                     End If
                     .KASI_GAK = CDec(row("KASI_GAK"))
                     .KASI_ZEI = CDec(row("KASI_ZEI"))
-                    .KASI_ZEIKEISAN = GetKasiZeiKeisan(g_nUriTenkiKbn, key.TAX_PROC_FL, CType(row("ZEIDEN_FL"), AppDefs.genmZeidenFl), blnGyaku)
+                    .KASI_ZEIKEISAN = GetKasiZeiKeisan(g_nUriTenkiKbn, key.TAX_PROC_FL, CType(row("ZEIDEN_FL"), FKDef.genmZeidenFl), blnGyaku)
                     ' Left untrimmed, unlike the other text fields. The rate kind and rate are
                     ' filled only when this class is non-blank.
                     .KASI_ZEIKBN = CStr(row("BUGYO_I_ZEIKBN"))
@@ -425,8 +425,8 @@ PROC_EXIT:
                         .KASI_ZEISYUBETSU = ""
                         .KASI_ZEIRIT = ""
                     End If
-                    Select Case CType(row("C83_KASI_TORISK_KBN"), AppDefs.genmBubyoIToriskKbn)
-                        Case AppDefs.genmBubyoIToriskKbn.Toksk
+                    Select Case CType(row("C83_KASI_TORISK_KBN"), FKDef.genmBubyoIToriskKbn)
+                        Case FKDef.genmBubyoIToriskKbn.Toksk
                             .KASI_TORISK = key.TOKSK_BUGYO_TORISK
                         Case Else
                             .KASI_TORISK = ""

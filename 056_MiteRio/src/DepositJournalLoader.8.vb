@@ -22,14 +22,14 @@ Partial Module DepositJournalLoader
     ''' allocated. Returns 0 on success, 15 on Com01Err.Inv with no message, -100 on cancel, and
     ''' -255 with PO_ErrMsg set on any other failure.
     ''' </summary>
-    Private Function ReadWkData_Uri_2_DayGrp(ByRef PI_frmSyori As ProgressForm, _
+    Private Function ReadWkData_Uri_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001, _
                                             ByVal PI_IsAkaTenki As Boolean, _
                                             ByRef PO_ErrMsg As String) As Integer
         Const ProcName As String = "ReadWkData_Uri_2_DayGrp"
 
         Dim RtnCode As Integer = -255
         Dim SQL As String
-        Dim Com0601 As CommonDefinitions.Com01Err
+        Dim Com0601 As Com01Def.Com01Err
         Dim WF22_SHIWAKE_URI_DS As DataSet = Nothing
         '2018/06/13 リニューアル対応 ADD START -------------------------------------
         Dim nIdxW As Integer
@@ -57,7 +57,7 @@ Partial Module DepositJournalLoader
             '------------------------------------------------------------------------------------------
             ' 2016/10/25 修正依頼対応（D判定） CHG START
             '------------------------------------------------------------------------------------------
-            If (gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+            If (gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                 SQL = SQL & " SW.M28_BUGYO_BMN, "
             Else
                 SQL = SQL & " SPACE(4) AS M28_BUGYO_BMN, "
@@ -138,7 +138,7 @@ Partial Module DepositJournalLoader
             SQL = SQL & " SW.DEN_YMD, "
             ' The GROUP BY must list the same non-aggregated columns as the SELECT. The
             ' SPACE(4) constant is left out when departments are off.
-            If (gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+            If (gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                 SQL = SQL & " SW.M28_BUGYO_BMN, "
             End If
             SQL = SQL & " SW.DENKU_CD, "
@@ -171,7 +171,7 @@ Partial Module DepositJournalLoader
             ' group whose lines cancel out, such as +500 and -500, produces no record.
             SQL = SQL & " NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) "
             SQL = SQL & "ORDER BY "
-            If (gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+            If (gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                 ' Date and department must lead the sort, or the break check below would split
                 ' one day into several vouchers.
                 SQL = SQL & " WK.DEN_YMD, WK.M28_BUGYO_BMN, WK.KARI_KMK, WK.DENKU_CD "
@@ -184,7 +184,7 @@ Partial Module DepositJournalLoader
             If Com0601 <> 0 Then
                 ' Com01Err.Inv returns 15 without a message. Other failures keep -255 and set
                 ' the message.
-                If Com0601 = CommonDefinitions.Com01Err.Inv Then
+                If Com0601 = Com01Def.Com01Err.Inv Then
                     RtnCode = 15
                 Else
                     PO_ErrMsg = "奉行仕訳ワーク(売上)の読み込みに失敗しました。"
@@ -276,7 +276,7 @@ Partial Module DepositJournalLoader
                     '------------------------------------------------------------------------------------------
                     ' 2016/10/25 修正依頼対応（D判定） CHG START
                     '------------------------------------------------------------------------------------------
-                    If (gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+                    If (gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                         ' Flag 1 takes the department from the group's M28_BUGYO_BMN.
                         ' Otherwise the fixed department from C83_BUGYO is used.
                         If CInt(dr.Item("C83_KARI_BMN_FL")) = 1 Then
@@ -302,7 +302,7 @@ Partial Module DepositJournalLoader
                     '------------------------------------------------------------------------------------------
                     ' 2016/10/25 修正依頼対応（D判定） CHG START
                     '------------------------------------------------------------------------------------------
-                    If (gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari) Then
+                    If (gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                         If CInt(dr.Item("C83_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = currKey.BUKA_BUGYO_BMN
                         Else
@@ -316,7 +316,7 @@ Partial Module DepositJournalLoader
                     '------------------------------------------------------------------------------------------
                     .KASI_GAK = CDec(dr.Item("KASI_GAK"))
                     .KASI_ZEI = CDec(dr.Item("KASI_ZEI"))
-                    .KASI_ZEIKEISAN = GetKasiZeiKeisan(g_nUriTenkiKbn, currKey.TAX_PROC_FL, CType(CInt(dr.Item("ZEIDEN_FL")), AppDefs.genmZeidenFl), GyakuSiwakeFlg)
+                    .KASI_ZEIKEISAN = GetKasiZeiKeisan(g_nUriTenkiKbn, currKey.TAX_PROC_FL, CType(CInt(dr.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), GyakuSiwakeFlg)
                     .KASI_ZEIKBN = CStr(dr.Item("BUGYO_I_ZEIKBN"))
                     ' Tax type and rate are filled only when a tax class is present.
                     ' ZEIRIT_KBN may be 0 from the ISNULL above.
@@ -332,7 +332,7 @@ Partial Module DepositJournalLoader
                     ' An empty description falls back to the slash-formatted voucher date
                     ' followed by DENKU_RM.
                     If .TEKIYOU = "" Then
-                        .TEKIYOU = DateConverter.ToYMDFormat(currKey.DEN_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(dr.Item("DENKU_RM")).Trim
+                        .TEKIYOU = Com06.ToYMDFormat(currKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(dr.Item("DENKU_RM")).Trim
                     End If
                     .FUSEN_COLOR = CInt(dr.Item("C83_FUSEN_COLOR"))
                     .FUSEN_MOJI = CStr(dr.Item("C83_FUSEN_MOJI")).Trim

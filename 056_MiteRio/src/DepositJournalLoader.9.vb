@@ -10,13 +10,13 @@ Partial Module DepositJournalLoader
     '　　　：-100      ：ユーザ・キャンセル
     '　　　：左記以外  ：異常終了
     '-------------------------------------------------------------------------------
-    Private Function ReadWkData_Uri_3_ToriskGrp(ByRef PI_frmSyori As ProgressForm, _
+    Private Function ReadWkData_Uri_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, _
                                                 ByVal PI_IsAkaTenki As Boolean, _
                                                 ByRef PO_ErrMsg As String) As Integer
 
         ' This stays -255 for any failure that does not set another code.
         Dim nRet As Integer = -255
-        Dim typErr As CommonDefinitions.Com01Err
+        Dim typErr As Com01Def.Com01Err
         Dim strSQL As String
         Dim dtsReadWk As DataSet = Nothing
         Dim i As Integer
@@ -41,7 +41,7 @@ Partial Module DepositJournalLoader
             strSQL &= " SW.TAX_PROC_FL, "
             strSQL &= " SW.M32_TOKSK_RM, "
             strSQL &= " SW.M32_BUGYO_TORISK, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL &= " SW.M28_BUGYO_BMN, "
             Else
                 strSQL &= " SPACE(4) AS M28_BUGYO_BMN, "
@@ -99,7 +99,7 @@ Partial Module DepositJournalLoader
             strSQL &= " INNER JOIN C83_BUGYO AS BSM ON "
             strSQL &= "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays closed.
-            strSQL &= "   BSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL &= "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL &= "   BSM.TENKI_KBN = " & 3 & ") "
             'H01課税取引テーブルとのジョイン
             strSQL &= " LEFT JOIN M01_KAZEI_HD AS M01H ON "
@@ -121,7 +121,7 @@ Partial Module DepositJournalLoader
             strSQL &= " SW.TAX_PROC_FL, "
             strSQL &= " SW.M32_TOKSK_RM, "
             strSQL &= " SW.M32_BUGYO_TORISK, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL &= " SW.M28_BUGYO_BMN, "
             End If
             strSQL &= " SW.DENKU_CD, "
@@ -154,7 +154,7 @@ Partial Module DepositJournalLoader
             ' For example, +1000 and -1000 in one group produce no record.
             strSQL &= " NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) "
             strSQL &= "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' The break test below compares customer, tax treatment and department. The sort
                 ' must begin with those keys, or one group would be split into several vouchers.
                 strSQL &= " WK.TOKSK_CD, WK.TAX_PROC_FL, WK.M28_BUGYO_BMN, WK.KARI_KMK, WK.DENKU_CD "
@@ -166,9 +166,9 @@ Partial Module DepositJournalLoader
             dtsReadWk = New DataSet
             ' Com01Err.Inv means no rows and returns 15. Any other error keeps -255 and sets a
             ' message.
-            typErr = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dtsReadWk, "")
+            typErr = FK01.gcnnMain.ExecuteAdapter(strSQL, dtsReadWk, "")
             If typErr <> 0 Then
-                If typErr = CommonDefinitions.Com01Err.Inv Then
+                If typErr = Com01Def.Com01Err.Inv Then
                     'データがなかったとき
                     nRet = 15
                     Exit Try
@@ -216,7 +216,7 @@ Partial Module DepositJournalLoader
                         If g_nSyutuKjn = 0 Then
                             typPrvGrpKey.DEN_YMD = VoucherDateTo.Trim
                         Else
-                            typPrvGrpKey.DEN_YMD = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)
+                            typPrvGrpKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                         End If
 
                         '今見ている行の値を保持
@@ -272,7 +272,7 @@ Partial Module DepositJournalLoader
                         '借方補助科目コード
                         .KARI_HJO = ""
                         '借方部門コード
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             ' Flag 1 takes the department from the journal group. Otherwise the
                             ' department comes from the master.
                             If CInt(drRow.Item("C83_KARI_BMN_FL")) = 1 Then
@@ -300,7 +300,7 @@ Partial Module DepositJournalLoader
                         '借方取引先
                         Select Case CInt(drRow.Item("C83_KARI_TORISK_KBN"))
                             ' The partner is filled only when the master asks for the customer.
-                            Case AppDefs.genmBubyoIToriskKbn.Toksk
+                            Case FKDef.genmBubyoIToriskKbn.Toksk
                                 .KARI_TORISK = typPrvGrpKey.TOKSK_BUGYO_TORISK
                             Case Else
                                 .KARI_TORISK = ""
@@ -312,7 +312,7 @@ Partial Module DepositJournalLoader
                         '貸方補助科目コード
                         .KASI_HJO = ""
                         '貸方部門コード
-                        If AppGlobals.gunySIWAKE_BMN = AppDefs.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             If CInt(drRow.Item("C83_KASI_BMN_FL")) = 1 Then
                                 '仕訳の部門コード
                                 .KASI_BMN = typPrvGrpKey.BUKA_BUGYO_BMN
@@ -343,7 +343,7 @@ Partial Module DepositJournalLoader
                         End If
                         '貸方取引先
                         Select Case CInt(drRow.Item("C83_KASI_TORISK_KBN"))
-                            Case AppDefs.genmBubyoIToriskKbn.Toksk
+                            Case FKDef.genmBubyoIToriskKbn.Toksk
                                 .KASI_TORISK = typPrvGrpKey.TOKSK_BUGYO_TORISK
                             Case Else
                                 .KASI_TORISK = ""
@@ -362,7 +362,7 @@ Partial Module DepositJournalLoader
                                              Trim(typPrvGrpKey.TOKSK_BUGYO_TORISK)
                             Else
                                 '出力区分が「月」
-                                .TEKIYOU = Right(DateConverter.Com06_99toDD(VoucherDateFrom), 4) & " " & _
+                                .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & _
                                              Trim(typPrvGrpKey.TORISK_CD) & " " & _
                                              Trim(typPrvGrpKey.TOKSK_BUGYO_TORISK)
                             End If

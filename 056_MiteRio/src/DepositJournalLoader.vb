@@ -146,7 +146,7 @@ Partial Module DepositJournalLoader
         Dim FuncRetc As Integer
         Dim bInTrans As Boolean = False
 
-        Dim frmCom As ProgressForm = Nothing
+        Dim frmCom As FRM_COM09_001 = Nothing
 
         '振票関連
         Dim sFURI_KMK_CD As String = ""
@@ -164,7 +164,7 @@ Partial Module DepositJournalLoader
             ReDim g_SiwakeByKessan(0)
 
             'フォームクラス生成
-            frmCom = New ProgressForm(PI_OwnerForm, True, _
+            frmCom = New FRM_COM09_001(PI_OwnerForm, True, _
                                        {C_NOTICE_MAKE_WK, C_NOTICE_SET_KIN, C_NOTICE_READ_WK, _
                                         C_NOTICE_UPDATE_DB, C_NOTICE_WRITE_TXT})
 
@@ -802,7 +802,7 @@ Err_Exit:
     Private Function Delete_WF23_SIWAKE_XXX_All(ByRef PO_ErrMsg As String) As Integer
         Delete_WF23_SIWAKE_XXX_All = -255
 
-        Dim GcomDb As CommonDefinitions.Com01Err
+        Dim GcomDb As Com01Def.Com01Err
         Dim sSql As String
         Dim lngRecCnt As Integer
 
@@ -817,7 +817,7 @@ Err_Exit:
             Select Case GcomDb
                 ' LockErr is listed before the generic non-zero case because Select Case takes the
                 ' first match; swapping them would hide the lock message.
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + _
                                 "(奉行仕訳ワーク(売上))"
                     GoTo Err_Exit
@@ -832,7 +832,7 @@ Err_Exit:
 
             GcomDb = gcnnMain.RunSql(sSql, lngRecCnt)
             Select Case GcomDb
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + _
                                 "(奉行仕訳ワーク(入金))"
                     GoTo Err_Exit
@@ -847,7 +847,7 @@ Err_Exit:
 
             GcomDb = gcnnMain.RunSql(sSql, lngRecCnt)
             Select Case GcomDb
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + _
                                 "(奉行仕訳ワーク(仕入))"
                     GoTo Err_Exit
@@ -862,7 +862,7 @@ Err_Exit:
 
             GcomDb = gcnnMain.RunSql(sSql, lngRecCnt)
             Select Case GcomDb
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" + vbCrLf + _
                                 "(奉行仕訳ワーク(支払))"
                     GoTo Err_Exit

@@ -140,7 +140,7 @@ Public Class FRM_F23_001
 
             ' 起動するためのチェック
             ' 起動権限をチェックする
-            If Not AppGlobals.FK01_Kengen_CanExecute(-1) Then
+            If Not FK01.FK01_Kengen_CanExecute(-1) Then
                 strErrMsg = "奉行仕訳作成の実行権限がありません。"
             End If
 
@@ -172,7 +172,7 @@ Public Class FRM_F23_001
         blnIni = False
         Try 'TRY(1) 20191017
             ' DBへの更新/挿入(INSERT)系oracle文を実行する場合、必ず以下を最初に実行する。
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 ' Exit Sub still runs Finally. blnIni stays False, so the screen is switched to
                 ' InitErr and any message is shown.
                 Exit Sub
@@ -188,10 +188,10 @@ Public Class FRM_F23_001
 
             ' Template file name built from the program ID and name. It must exist in the Excel
             ' folder for printing.
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppGlobals.gstrPgID & "_" & AppGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' ini ファイルから、ウィンドウの位置、大きさを復元する。
-            If PathUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = FKNumDef.RETURN_OK Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = FKNumDef.RETURN_OK Then
                 ' The ini WindowState value holds the number of the FormWindowState value saved on
                 ' close. 1 (minimized) restores nothing, 2 maximizes, and any other number
                 ' restores position and size.
@@ -202,17 +202,17 @@ Public Class FRM_F23_001
                             Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                         Case Else
                             '最小の場合、起動時に既定サイズで起動されるため、位置情報のみ復元するようにします。
-                            If PathUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = FKNumDef.RETURN_OK Then
                                 If IsNumeric(strWk) Then Me.Left = CInt(strWk)
                             End If
-                            If PathUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = FKNumDef.RETURN_OK Then
                                 If IsNumeric(strWk) Then Me.Top = CInt(strWk)
                             End If
 
-                            If PathUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = FKNumDef.RETURN_OK Then
                                 If IsNumeric(strWk) Then Me.Width = CInt(strWk)
                             End If
-                            If PathUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = FKNumDef.RETURN_OK Then
                                 If IsNumeric(strWk) Then Me.Height = CInt(strWk)
                             End If
                     End Select
@@ -221,7 +221,7 @@ Public Class FRM_F23_001
 
             ' Shows whether tax is calculated per line or per slip. Any value other than per line
             ' is shown as per slip.
-            lblZeiSansyutu.Text = If(AppGlobals.gunyZEI_SANSYUTU = AppDefs.genmZeiSansyutu.Gyou, "行単位", "伝票単位")
+            lblZeiSansyutu.Text = If(FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou, "行単位", "伝票単位")
 
             ' データの読込
             If Read_C33_KOUSIN(strErrMsg) < 0 Then
@@ -269,16 +269,16 @@ Public Class FRM_F23_001
                 End If
             End With
             ' ini ファイルからSiwakeTxt_Dir を復元する。
-            If PathUtility.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SiwakeTxt_Dir", strWk) = FKNumDef.RETURN_OK And strWk <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SiwakeTxt_Dir", strWk) = FKNumDef.RETURN_OK And strWk <> "" Then
                 m_sSiwakeTxt_Dir = strWk
             Else
-                m_sSiwakeTxt_Dir = AppGlobals.gstrMyTmpDirNm
+                m_sSiwakeTxt_Dir = FK01.gstrMyTmpDirNm
             End If
 
             ' The second startup parameter is taken as the calling form's handle. A non-numeric
             ' value throws here, and the screen ends in InitErr mode.
-            If AppGlobals.gstrAddParam.Length > 1 Then
-                m_Yobidasimoto_Handle = CInt(AppGlobals.gstrAddParam(1))
+            If FK01.gstrAddParam.Length > 1 Then
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
             End If
 
             ' ウィンドウに表示している値を、変数に格納する
@@ -342,24 +342,24 @@ Public Class FRM_F23_001
         ' so closing never stops here.
         Try
             ' log
-            AppGlobals.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
 
             ' ini ファイルへの書込み
-            Call PathUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SiwakeTxt_Dir", m_sSiwakeTxt_Dir)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SiwakeTxt_Dir", m_sSiwakeTxt_Dir)
 
             ' Change ウィンドウの大きさ、位置...  
             ' iniファイル書き込み(位置、サイズは常に記録)
-            Call PathUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-            Call PathUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            Call PathUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            Call PathUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            Call PathUtility.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             ' 呼出元FORMをTOPへ
             If m_Yobidasimoto_Handle <> 0 Then
                 ' The handle received as a startup parameter is stored as an Integer and turned
                 ' back into an IntPtr here.
-                Call AppGlobals.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), strWk)
+                Call FK01.FK01_FncToTopGamenEx(CType(m_Yobidasimoto_Handle, IntPtr), strWk)
             End If
 
         Catch ex As Exception
@@ -421,7 +421,7 @@ Public Class FRM_F23_001
             lblGaiyou.Text = C_GAIYOU_TENKIZUMI_KURO
 
         Else
-            If AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+            If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 lblGaiyou.Text = C_GAIYOU_MITENKI_AKA
             Else
                 lblGaiyou.Text = C_GAIYOU_MITENKI_KURO
@@ -700,7 +700,7 @@ Public Class FRM_F23_001
         strErrMsg = ""
         Try
             ' log
-            AppGlobals.FK01_WriteOpeLog("履歴", "仕訳作成履歴の表示")
+            FK01.FK01_WriteOpeLog("履歴", "仕訳作成履歴の表示")
 
             oFrmRireki = New JournalHistoryForm
             oFrmRireki.ShowDialog(Me)
@@ -982,7 +982,7 @@ Public Class FRM_F23_001
     Private Function Read_C33_KOUSIN(ByRef PO_ErrMsg As String) As Integer
         Dim intReturn As Integer
         Dim strSQL As String
-        Dim enCom01Err As CommonDefinitions.Com01Err
+        Dim enCom01Err As Com01Def.Com01Err
         Dim dsData As DataSet = Nothing
         Dim rowData As DataRow
 
@@ -999,14 +999,14 @@ Public Class FRM_F23_001
             strSQL = strSQL & "FROM "
             strSQL = strSQL & " C33_KOUSIN AS SKR "
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SKR.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SKR.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL = strSQL & "ORDER BY "
             strSQL = strSQL & " SKR.UPDATE_YMD DESC "
             dsData = New DataSet
-            enCom01Err = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dsData, "")
+            enCom01Err = FK01.gcnnMain.ExecuteAdapter(strSQL, dsData, "")
 
             Select Case enCom01Err
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' Ok is taken to mean at least one row. Every field below is read from that
                     ' first row.
                     rowData = dsData.Tables(0).Rows(0)
@@ -1014,7 +1014,7 @@ Public Class FRM_F23_001
                     g_nOutKbn = CType(rowData("OUTKBN"), genmOutKbn)
                     ' When red-black posting is on, the saved output kind is ignored and the
                     ' unposted kind is always used.
-                    If AppGlobals.gunyAKAKUROTENKI_KBN = AppDefs.genmAkakuroTenkiKbn.Ari Then
+                    If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         g_nOutKbn = genmOutKbn.Mi
                     End If
                     If g_nOutKbn = genmOutKbn.Sumi Then
@@ -1024,7 +1024,7 @@ Public Class FRM_F23_001
                     End If
                     ' Only the From value goes through Com06_99toDD. The To value is put into the
                     ' control as stored.
-                    txtDenYmd_Fr.Text = DateConverter.Com06_99toDD(CStr(rowData("KIKAN_FROM")).Trim)
+                    txtDenYmd_Fr.Text = Com06.Com06_99toDD(CStr(rowData("KIKAN_FROM")).Trim)
                     txtDenYmd_To.Text = CStr(rowData("KIKAN_TO")).Trim
 
                     g_nUriTenkiKbn = CType(rowData("TENKIKBN_URI"), genmTenkiKbn)
@@ -1077,7 +1077,7 @@ Public Class FRM_F23_001
 
                     intReturn = FKNumDef.RETURN_OK
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' 9999 : レコードが存在しません
                     g_nOutKbn = genmOutKbn.Mi
                     radOutKbn_Mi.Checked = True
@@ -1215,17 +1215,17 @@ Public Class FRM_F23_001
                 Case genmTenkiKbn.None : sLogStr = sLogStr & "出力なし"
             End Select
             Console.WriteLine(sLogStr)
-            AppGlobals.FK01_WriteOpeLog("実行", sLogStr)
+            FK01.FK01_WriteOpeLog("実行", sLogStr)
 
             '----------------------------------------
             ' Make Siwake Proc
             '----------------------------------------
-            m_sSyoriTime = AppGlobals.gcnnMain.GetSvrTime(False)
+            m_sSyoriTime = FK01.gcnnMain.GetSvrTime(False)
             If SiwakeProc(Me, m_sSyoriTime, strErrMsg) <> FKNumDef.RETURN_OK Then
                 Exit Sub
             End If
             ' 本画面を前面に表示します
-            Call AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+            Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
 
             ' g_SiwakeByKessan is used from index 1, and index 0 is never read here. So Length - 1
@@ -1316,10 +1316,10 @@ Public Class FRM_F23_001
             ' field. It is disabled again afterwards because SubMakeSiwakeTxt re-enables it in its
             ' own Finally. Yes clears the error and continues. No returns with an empty message,
             ' so no second box is shown.
-            If Trim(AppGlobals.gunyINP_MIN_YMD) <> "" AndAlso AppGlobals.gunyINP_MIN_YMD > txtDenYmd_Fr.Text Then
+            If Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso FK01.gunyINP_MIN_YMD > txtDenYmd_Fr.Text Then
                 Me.Enabled = True
                 txtDenYmd_Fr.Focus()
-                dialR = MessageBox.Show("出力期間には、入力可能年月日自(" & DateConverter.ToYMDFormat(AppGlobals.gunyINP_MIN_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。" & ControlChars.CrLf _
+                dialR = MessageBox.Show("出力期間には、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。" & ControlChars.CrLf _
                                         & "続行しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                 Me.Enabled = False
                 If dialR = Windows.Forms.DialogResult.Yes Then
@@ -1333,10 +1333,10 @@ Public Class FRM_F23_001
             End If
             ' This is the same confirm-or-stop rule as above, applied to the upper limit of the
             ' allowed input dates.
-            If Trim(AppGlobals.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd_To.Text > AppGlobals.gunyINP_MAX_YMD Then
+            If Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd_To.Text > FK01.gunyINP_MAX_YMD Then
                 Me.Enabled = True
                 txtDenYmd_To.Focus()
-                dialR = MessageBox.Show("出力期間には、入力可能年月日至(" & DateConverter.ToYMDFormat(AppGlobals.gunyINP_MAX_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。" & ControlChars.CrLf _
+                dialR = MessageBox.Show("出力期間には、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。" & ControlChars.CrLf _
                                         & "続行しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                 Me.Enabled = False
                 If dialR = Windows.Forms.DialogResult.Yes Then
@@ -1402,7 +1402,7 @@ Public Class FRM_F23_001
             End If
             ' The default name is the file title, an underscore, and the server time in invariant
             ' "yyMMdd_HHmm" form: two-digit year, month, day, then 24-hour hour and minute.
-            strFileName = C_SIWAKETXT_FILETITLE & "_" & DateConverter.Com06_ToDate(AppGlobals.gcnnMain.GetSvrTime(False), DateConverter.DATESTR_TYPE.ALL).ToString("yyMMdd_HHmm", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            strFileName = C_SIWAKETXT_FILETITLE & "_" & Com06.Com06_ToDate(FK01.gcnnMain.GetSvrTime(False), Com06.DATESTR_TYPE.ALL).ToString("yyMMdd_HHmm", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             strFileName = strFileName & ".txt"
             With SaveFileDialog1
                 .Title = "出力先txtファイルの指定"
@@ -1421,7 +1421,7 @@ Public Class FRM_F23_001
 
             PO_FullPath = SaveFileDialog1.FileName
             ' フルパスから 、ディレクトリ名とファイル名に分解する
-            Call PathUtility.Com05_PathSeparate(PO_FullPath, strDirPath, strFileName)
+            Call Com05.Com05_PathSeparate(PO_FullPath, strDirPath, strFileName)
 
             ' 既存Textファイルの削除
             If Dir(PO_FullPath) = strFileName Then
@@ -1469,7 +1469,7 @@ Public Class FRM_F23_001
         strErrMsg = ""
         Try
             ' log
-            AppGlobals.FK01_WriteOpeLog("印刷", "仕訳作成リストの出力")
+            FK01.FK01_WriteOpeLog("印刷", "仕訳作成リストの出力")
 
             ' 処理中の盤面を作る
             Me.Enabled = False
@@ -1524,7 +1524,7 @@ Public Class FRM_F23_001
     Private Function ReportOut(ByRef PO_ErrMsg As String) As Integer
         Dim intReturn As Integer
         Dim intWk As Integer = 0
-        Dim frmPB As ProgressForm = Nothing
+        Dim frmPB As FRM_COM09_001 = Nothing
 
         ' 初期設定
         intReturn = -255
@@ -1537,20 +1537,20 @@ Public Class FRM_F23_001
             ' object.
             XlsxReport1.Dispose()
             XlsxReport1 = New CellReport
-            frmPB = New ProgressForm(Me, True, {C_NOTICE_MAKE_XLS})
+            frmPB = New FRM_COM09_001(Me, True, {C_NOTICE_MAKE_XLS})
             With m_Step_MakeXls
                 frmPB.ShowProgress(.StepNo, .PbrVal, .PbrMax)
             End With
 
             ' The template is named from the program ID and name (see m_ExcelTemplateNm). The
             ' check list cannot be built when that file is missing from the Excel folder.
-            If PathUtility.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> FKNumDef.RETURN_OK Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> FKNumDef.RETURN_OK Then
                 PO_ErrMsg = "デザインファイルがありません" & ControlChars.CrLf _
-                    & "(" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                    & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
-            XlsxReport1.FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+            XlsxReport1.FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
             XlsxReport1.Report.Start(CType(0, ReportMode), C_GAMEN_NAME)
             XlsxReport1.Report.File()
 
@@ -1564,7 +1564,7 @@ Public Class FRM_F23_001
                     XlsxReport1.Page.Start(C_LIST_FORMAT_SHEETNAME, "1")
                 Catch ex As Exception
                     PO_ErrMsg = "奉行仕訳作成リストのデザインファイル" & ControlChars.CrLf _
-                        & "　" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ControlChars.CrLf _
+                        & "　" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ControlChars.CrLf _
                         & "内に、シート名「" & C_LIST_FORMAT_SHEETNAME & "」が存在しないか破損しているため、" & ControlChars.CrLf _
                         & "処理を行えません。"
                     ' Return inside Try still runs Finally, which ends the report and closes the
@@ -1616,7 +1616,7 @@ Public Class FRM_F23_001
             Next
 
             ' プレビュー処理
-            Dim oFrmTHPrev As FRM_COM01_Preview = New FRM_COM01_Preview(C_GAMEN_NAME, AppGlobals.gstrMyTmpDirNm & "\" & "奉行仕訳作成", "")
+            Dim oFrmTHPrev As FRM_COM01_Preview = New FRM_COM01_Preview(C_GAMEN_NAME, FK01.gstrMyTmpDirNm & "\" & "奉行仕訳作成", "")
             oFrmTHPrev.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
             oFrmTHPrev.ShowDialog(Me)
             oFrmTHPrev.Dispose()
@@ -1674,7 +1674,7 @@ Public Class FRM_F23_001
             PO_ErrMsg = ""
 
             With XlsxReport1
-                .Cell("**伝票日付", 0, PI_RowPosGap).Value = DateConverter.ToYMDFormat(PI_SiwakeRec.DENPYO_YMD, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD)
+                .Cell("**伝票日付", 0, PI_RowPosGap).Value = Com06.ToYMDFormat(PI_SiwakeRec.DENPYO_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 .Cell("**伝票番号", 0, PI_RowPosGap).Value = PI_SiwakeRec.DENPYO_NO
                 ' Code fields are trimmed, then left-padded with spaces to the digit width set for
                 ' the accounting package. For example, "12" with width 4 becomes "  12". A blank
@@ -1682,37 +1682,37 @@ Public Class FRM_F23_001
                 If Trim(PI_SiwakeRec.KARI_BMN) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KARI_BMN.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_BMN_CD)
+                    strWk = PI_SiwakeRec.KARI_BMN.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_BMN_CD)
                 End If
                 .Cell("**借方部門", 0, PI_RowPosGap).Value = strWk
                 If Trim(PI_SiwakeRec.KASI_BMN) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KASI_BMN.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_BMN_CD)
+                    strWk = PI_SiwakeRec.KASI_BMN.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_BMN_CD)
                 End If
                 .Cell("**貸方部門", 0, PI_RowPosGap).Value = strWk
                 If Trim(PI_SiwakeRec.KARI_KMK) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KARI_KMK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_KMK_CD)
+                    strWk = PI_SiwakeRec.KARI_KMK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_KMK_CD)
                 End If
                 .Cell("**借方科目", 0, PI_RowPosGap).Value = strWk
                 If Trim(PI_SiwakeRec.KASI_KMK) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KASI_KMK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_KMK_CD)
+                    strWk = PI_SiwakeRec.KASI_KMK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_KMK_CD)
                 End If
                 .Cell("**貸方科目", 0, PI_RowPosGap).Value = strWk
                 If Trim(PI_SiwakeRec.KARI_HJO) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KARI_HJO.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_HJO_CD)
+                    strWk = PI_SiwakeRec.KARI_HJO.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_HJO_CD)
                 End If
                 .Cell("**借方補助", 0, PI_RowPosGap).Value = strWk
                 If Trim(PI_SiwakeRec.KASI_HJO) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KASI_HJO.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_HJO_CD)
+                    strWk = PI_SiwakeRec.KASI_HJO.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_HJO_CD)
                 End If
                 .Cell("**貸方補助", 0, PI_RowPosGap).Value = strWk
                 .Cell("**借方金額", 0, PI_RowPosGap).Value = PI_SiwakeRec.KARI_GAK
@@ -1727,13 +1727,13 @@ Public Class FRM_F23_001
                 If Trim(PI_SiwakeRec.KARI_TORISK) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KARI_TORISK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_TORSK_CD)
+                    strWk = PI_SiwakeRec.KARI_TORISK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_TORSK_CD)
                 End If
                 .Cell("**借方取引先", 0, PI_RowPosGap).Value = strWk
                 If Trim(PI_SiwakeRec.KASI_TORISK) = "" Then
                     strWk = ""
                 Else
-                    strWk = PI_SiwakeRec.KASI_TORISK.Trim.PadLeft(AppGlobals.gunyBUGYO_I_KETA_TORSK_CD)
+                    strWk = PI_SiwakeRec.KASI_TORISK.Trim.PadLeft(FK01.gunyBUGYO_I_KETA_TORSK_CD)
                 End If
                 .Cell("**貸方取引先", 0, PI_RowPosGap).Value = strWk
                 'Modif 2020.01.31↑
@@ -1750,7 +1750,7 @@ Public Class FRM_F23_001
                 .Cell("**摘要", 0, PI_RowPosGap).Value = PI_SiwakeRec.TEKIYOU
                 ' The tag text is cut to 40 units by Com06_StrCut. "･･･" is added only when
                 ' something was actually cut.
-                strWk = DateConverter.Com06_StrCut(PI_SiwakeRec.FUSEN_MOJI, 40, "L", False)
+                strWk = Com06.Com06_StrCut(PI_SiwakeRec.FUSEN_MOJI, 40, "L", False)
                 If strWk <> PI_SiwakeRec.FUSEN_MOJI Then strWk = strWk & "･･･"
                 .Cell("**付箋文字", 0, PI_RowPosGap).Value = strWk
             End With

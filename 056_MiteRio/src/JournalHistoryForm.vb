@@ -107,8 +107,8 @@ Public Class JournalHistoryForm
             End With
 
             ' The header shows the same company code that filters the query below.
-            CompanyCodeLabel.Text = AppGlobals.gstrKaiCd
-            CompanyNameLabel.Text = AppGlobals.gstrKaiMei
+            CompanyCodeLabel.Text = FK01.gstrKaiCd
+            CompanyNameLabel.Text = FK01.gstrKaiMei
 
             ' Exit Try keeps -255 and the message from SpdDataSetting, and the constructor shows
             ' that message.
@@ -178,7 +178,7 @@ Public Class JournalHistoryForm
 
         SpdDataSetting = -255
 
-        Dim errCode As CommonDefinitions.Com01Err
+        Dim errCode As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim jknOutKbn As String
@@ -203,15 +203,15 @@ Public Class JournalHistoryForm
             strSQL = strSQL & "WHERE "
             ' Quotes in the company code are doubled so the code stays inside one SQL literal, for
             ' example O'K becomes O''K.
-            strSQL = strSQL & " SKR.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SKR.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             strSQL = strSQL & "ORDER BY"
             strSQL = strSQL & " SKR.UPDATE_YMD DESC "
 
             ds = New DataSet
 
-            errCode = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            errCode = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             If errCode <> 0 Then
-                If errCode = CommonDefinitions.Com01Err.Inv Then
+                If errCode = Com01Def.Com01Err.Inv Then
                     ' A positive return here is not treated as a failure: MyInitialize only checks
                     ' for a negative result, so the dialog opens with an empty grid and no
                     ' message. The Finally block still disposes ds.
@@ -259,8 +259,8 @@ Public Class JournalHistoryForm
                 SpdComm.SetCellValue_String(spd1_Main, rowIdx, colIdx.SYUTU_KJN, jknDate, False)
 
                 '期間(FROM～TO)
-                SpdComm.SetCellValue_String(spd1_Main, rowIdx, colIdx.KIKAN_FRM, DateConverter.ToYMDFormat(dsLoopRow("KIKAN_FROM"), DateConverter.FORMAT_DATE_TYPE.SLASH_YMD), False)
-                SpdComm.SetCellValue_String(spd1_Main, rowIdx, colIdx.KIKAN_TO, DateConverter.ToYMDFormat(dsLoopRow("KIKAN_TO"), DateConverter.FORMAT_DATE_TYPE.SLASH_YMD), False)
+                SpdComm.SetCellValue_String(spd1_Main, rowIdx, colIdx.KIKAN_FRM, Com06.ToYMDFormat(dsLoopRow("KIKAN_FROM"), Com06.FORMAT_DATE_TYPE.SLASH_YMD), False)
+                SpdComm.SetCellValue_String(spd1_Main, rowIdx, colIdx.KIKAN_TO, Com06.ToYMDFormat(dsLoopRow("KIKAN_TO"), Com06.FORMAT_DATE_TYPE.SLASH_YMD), False)
 
                 '転記単位：売上転記
                 Select Case CInt(dsLoopRow("TENKIKBN_URI"))

@@ -128,7 +128,7 @@ Module ZenginFileData
             SqlStr = MakeSql(PI_DenYmd)
             dsSHA = New DataSet
             ComErr = FK01.gcnnMain.ExecuteAdapter(SqlStr, dsSHA, "")
-            If ComErr <> Com01Def.Com01Err.NoErr Then
+            If ComErr <> Com01Def.Com01Err.Ok Then
                 If ComErr = Com01Def.Com01Err.Inv Then
                     RtnCode = 15
                 Else

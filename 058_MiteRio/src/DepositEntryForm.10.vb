@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.Text
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '----------------------------------------------
     '　Const
@@ -36,12 +36,12 @@ Partial Public Class DepositEntryForm
             PO_ErrMsg = ""          'エラーメッセージをクリア
 
             '運用情報取得
-            AccountingHelper.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             With m_Saiban
                 ' The duplicate-number check applies only when slip numbers are typed by the user;
                 ' with other numbering methods the number is not taken from this box.
-                If (.SAIBANHOU = FormDefs.genmSaibanHou.Nyuryoku) Then '採番方法が「入力」の場合
+                If (.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku) Then '採番方法が「入力」の場合
 
                     '該当伝票番号データがあるかチェック
                     If txtDenNo.Text = "" Then
@@ -75,7 +75,7 @@ Partial Public Class DepositEntryForm
                                 PO_FocusCtl = txtDenNo
                                 GoTo Ret
                             End If
-                        Case CommonDefinitions.Com01Err.Inv  '該当データなし-->OK処理続行
+                        Case Com01Def.Com01Err.Inv  '該当データなし-->OK処理続行
                         Case Else   'エラー
                             GoTo Ret
                     End Select
@@ -95,7 +95,7 @@ Partial Public Class DepositEntryForm
                     PO_FocusCtl = txtTokskCd
                     ' Only the not-found result writes a message here; other non-zero results
                     ' return with focus on the code box and no message from this check.
-                    If rtn = CommonDefinitions.Com01Err.Inv Then
+                    If rtn = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "入力された得意先コードは存在しません。"
                     End If
                     GoTo Ret
@@ -129,7 +129,7 @@ Partial Public Class DepositEntryForm
                         End If
                     End If
                     '現金売上ケースではプロンプト
-                    If .GENKAKE_FL = FormDefs.genmGenKakeFl.Cash Then
+                    If .GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
                         If MessageBox.Show("この請求先は得意先登録時に現金売上に設定されているため、" & vbCrLf _
                                          & "基本的には入金入力を行う必要はありません。" & vbCrLf & vbCrLf _
                                          & "このまま新規伝票の登録を続行しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, _
@@ -140,9 +140,9 @@ Partial Public Class DepositEntryForm
                     End If
 
                     '国内/海外区分チェック
-                    If .GAIKOKU_FL = FormDefs.genmGaikokuFl.Soto Then  '海外の場合
+                    If .GAIKOKU_FL = FKDef.genmGaikokuFl.Soto Then  '海外の場合
                         '入金伝票作成可能なのは通常入金のみ
-                        If m_Target.NYUDEN_SYU_FL <> FormDefs.genmNyuShaDenSyuFl.Normal Then
+                        If m_Target.NYUDEN_SYU_FL <> FKDef.genmNyuShaDenSyuFl.Normal Then
                             ' Overseas billing parties allow only the normal slip type. No focus
                             ' control is set for this error.
                             PO_ErrMsg = "この請求先は海外のため、入金伝区種類は通常入金のみ指定可能です。"
@@ -199,7 +199,7 @@ Ret:
             PO_ErrMsg = ""          'エラーメッセージをクリア
 
             '運用情報取得
-            AccountingHelper.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             ' In quick edit the slip is chosen by m_Target.DATA_NO, so an empty slip-number box is
             ' not an error.
@@ -220,7 +220,7 @@ Ret:
                 rtn = .GetOneDenpyo(m_Target.DATA_NO, m_NykOld, PO_ErrMsg, False)
                 If rtn <> 0 Then
                     PO_FocusCtl = txtDenNo
-                    If rtn = CommonDefinitions.Com01Err.Inv Then
+                    If rtn = Com01Def.Com01Err.Inv Then
                         If PI_IsQuickEdit Then  '専用メニュー対応(2009/07/06)
                             PO_ErrMsg = "指定された入金伝票は既に削除されています。" & vbCrLf _
                                       & "（入金データヘッダ　データNo[" & m_Target.DATA_NO & "]）"
@@ -255,7 +255,7 @@ Ret:
                     rtn = GetTokskStruct(m_NykNew.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All)
                     If rtn <> 0 Then
                         PO_FocusCtl = txtDenNo
-                        If rtn = CommonDefinitions.Com01Err.Inv Then
+                        If rtn = Com01Def.Com01Err.Inv Then
                             PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf _
                                       & "指定伝票の得意先コード（" & m_NykNew.TOKSK_CD & "）が得意先マスタから削除されているため、" & vbCrLf _
                                       & "処理を続行できません"
@@ -264,8 +264,8 @@ Ret:
                     End If
 
                     '国内/海外区分チェック
-                    If m_Toksk.GAIKOKU_FL = FormDefs.genmGaikokuFl.Soto AndAlso _
-                       m_Target.NYUDEN_SYU_FL <> FormDefs.genmNyuShaDenSyuFl.Normal Then
+                    If m_Toksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto AndAlso _
+                       m_Target.NYUDEN_SYU_FL <> FKDef.genmNyuShaDenSyuFl.Normal Then
                         PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf _
                                   & "この請求先は海外であるにも関わらず、入金伝区種類が通常入金以外となっているため、" _
                                   & "本画面で処理続行できません。" & vbCrLf _
@@ -303,9 +303,9 @@ Ret:
                     'もし請求確定済みならメッセージを表示し、全てのボタンをEnabled=False
                     If Trim(m_Toksk.SEIQ_KAKUTEI_YMD) <> "" Then
                         '請求確定年月日が入金日より後(同日含む)なら書込禁止
-                        Dim strShimeYMD As String = DateUtil.Com06_99toDD(m_Toksk.SEIQ_KAKUTEI_YMD)
-                        Dim strShimeYMD_DD As String = DateUtil.Com06_99toDD((m_NykNew.SIME_YMD))
-                        Dim strShimeYMD_SL As String = DateUtil.ToYMDFormat(strShimeYMD_DD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
+                        Dim strShimeYMD As String = Com06.Com06_99toDD(m_Toksk.SEIQ_KAKUTEI_YMD)
+                        Dim strShimeYMD_DD As String = Com06.Com06_99toDD((m_NykNew.SIME_YMD))
+                        Dim strShimeYMD_SL As String = Com06.ToYMDFormat(strShimeYMD_DD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                         ' These are date strings from the same conversion, compared as text. A
                         ' confirmed billing date on or after the slip's closing date locks the
                         ' slip.
@@ -336,7 +336,7 @@ Ret:
             End With
 
             'ログへの書込み
-            AccountingHelper.FK01_WriteOpeLog("表示" _
+            FK01.FK01_WriteOpeLog("表示" _
                                  , "入金No: " & txtDenNo.Text _
                                    & ", 請求先コード: " & txtTokskCd.Text _
                                    & ", 伝票日付: " & m_NykNew.DEN_YMD)
@@ -354,10 +354,10 @@ Ret:
                     '-------------------------------
                     If m_Kengen.Edit Then '書込許可の場合
                         '入力可能年月日自のチェック
-                        If Trim(AccountingHelper.gunyINP_MIN_YMD) <> "" Then
+                        If Trim(FK01.gunyINP_MIN_YMD) <> "" Then
                             ' Bounds are date strings compared as text; an empty bound skips the
                             ' check.
-                            If AccountingHelper.gunyINP_MIN_YMD > m_NykNew.DEN_YMD Then
+                            If FK01.gunyINP_MIN_YMD > m_NykNew.DEN_YMD Then
                                 m_GamenKyoka.EditValue = False
                                 m_GamenKyoka.RowAdd = False
                                 m_GamenKyoka.RowDel = False
@@ -367,14 +367,14 @@ Ret:
                                 If PI_IsQuickEdit Then '専用メニュー対応(2009/07/06)
                                     Me.Show()
                                 End If
-                                MessageBox.Show("指定されたデータは、入力可能年月日自(" & DateUtil.ToYMDFormat(AccountingHelper.gunyINP_MIN_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、" _
+                                MessageBox.Show("指定されたデータは、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、" _
                                                 & "修正できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                         End If
 
                         '入力可能年月日至のチェック
-                        If Trim(AccountingHelper.gunyINP_MAX_YMD) <> "" Then
-                            If m_NykNew.DEN_YMD > AccountingHelper.gunyINP_MAX_YMD Then
+                        If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                            If m_NykNew.DEN_YMD > FK01.gunyINP_MAX_YMD Then
                                 m_GamenKyoka.EditValue = False
                                 m_GamenKyoka.RowAdd = False
                                 m_GamenKyoka.RowDel = False
@@ -384,7 +384,7 @@ Ret:
                                 If PI_IsQuickEdit Then '専用メニュー対応(2009/07/06)
                                     Me.Show()
                                 End If
-                                MessageBox.Show("指定されたデータは、入力可能年月日至(" & DateUtil.ToYMDFormat(AccountingHelper.gunyINP_MAX_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、" _
+                                MessageBox.Show("指定されたデータは、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、" _
                                                 & "修正できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             End If
                         End If
@@ -424,8 +424,8 @@ Ret:
                         With m_NykNew
                             ' Posted slips stay locked unless the posting-permission setting is
                             ' Ari.
-                            If .TENSO_FL = FormDefs.genmTensoFl.Sumi AndAlso _
-                               AccountingHelper.gunyTENKIKYOKA_KBN <> FormDefs.genmKyokaKbn.Ari Then
+                            If .TENSO_FL = FKDef.genmTensoFl.Sumi AndAlso _
+                               FK01.gunyTENKIKYOKA_KBN <> FKDef.genmKyokaKbn.Ari Then
                                 m_GamenKyoka.EditValue = False
                                 m_GamenKyoka.RowAdd = False
                                 m_GamenKyoka.RowDel = False
@@ -495,19 +495,19 @@ Ret:
                     ''「権限範囲」チェック
                     '-------------------------------
                     '入力可能年月日自のチェック
-                    If Trim(AccountingHelper.gunyINP_MIN_YMD) <> "" Then
-                        If AccountingHelper.gunyINP_MIN_YMD > m_NykNew.DEN_YMD Then
+                    If Trim(FK01.gunyINP_MIN_YMD) <> "" Then
+                        If FK01.gunyINP_MIN_YMD > m_NykNew.DEN_YMD Then
                             m_GamenKyoka.DbKousin = False
-                            MessageBox.Show("指定されたデータは、入力可能年月日自(" & DateUtil.ToYMDFormat(AccountingHelper.gunyINP_MIN_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、" _
+                            MessageBox.Show("指定されたデータは、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、" _
                                             & "削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                     End If
 
                     '入力可能年月日至のチェック
-                    If Trim(AccountingHelper.gunyINP_MAX_YMD) <> "" Then
-                        If m_NykNew.DEN_YMD > AccountingHelper.gunyINP_MAX_YMD Then
+                    If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                        If m_NykNew.DEN_YMD > FK01.gunyINP_MAX_YMD Then
                             m_GamenKyoka.DbKousin = False
-                            MessageBox.Show("指定されたデータは、入力可能年月日至(" & DateUtil.ToYMDFormat(AccountingHelper.gunyINP_MAX_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、" _
+                            MessageBox.Show("指定されたデータは、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、" _
                                             & "削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         End If
                     End If
@@ -533,8 +533,8 @@ Ret:
 
                     '転記済みデータの削除禁止
                     With m_NykNew
-                        If .TENSO_FL = FormDefs.genmTensoFl.Sumi AndAlso _
-                           AccountingHelper.gunyTENKIKYOKA_KBN <> FormDefs.genmKyokaKbn.Ari Then
+                        If .TENSO_FL = FKDef.genmTensoFl.Sumi AndAlso _
+                           FK01.gunyTENKIKYOKA_KBN <> FKDef.genmKyokaKbn.Ari Then
                             m_GamenKyoka.DbKousin = False
                             MessageBox.Show("指定されたデータは転記済みのため、削除できません。" _
                                            , C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -595,7 +595,7 @@ Ret:
             PO_ErrMsg = ""          'エラーメッセージをクリア
 
             '伝票番号
-            If m_Saiban.SAIBANHOU <> FormDefs.genmSaibanHou.Nyuryoku Then  '採番方法が「入力」以外なら
+            If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then  '採番方法が「入力」以外なら
                 txtDenNo.Text = m_Saiban.DEN_NO
                 txtDenNo.Modified = False
             End If
@@ -603,10 +603,10 @@ Ret:
             '請求先コード
             rtn = GetTokskStruct(PI_TokskCd, MasterDefinitions.defFindSiyoKbn.All)
             If rtn <> 0 Then
-                If rtn = CommonDefinitions.Com01Err.Inv Then
+                If rtn = Com01Def.Com01Err.Inv Then
                     ' The not-found code is returned as is so the caller can tell a deleted master
                     ' apart from other failures, which keep the default failure value.
-                    RtnValue = CommonDefinitions.Com01Err.Inv
+                    RtnValue = Com01Def.Com01Err.Inv
                     PO_ErrMsg = "システムエラーです。" & vbCrLf _
                               & "この得意先のマスタデータが削除されています。"
                 End If
@@ -627,7 +627,7 @@ Ret:
                 End If
 
                 '入出金伝区種類設定
-                m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.Normal  '新規作成モードなので、固定値(0)を設定-->画面表示
+                m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.Normal  '新規作成モードなので、固定値(0)を設定-->画面表示
                 Set_radNyuDenSyuFl(m_Target.NYUDEN_SYU_FL)
 
                 '売上伝票選択ワーク初期化
@@ -647,8 +647,8 @@ Ret:
             '支払の単体を読込
             rtn = _paymentManager.GetOneDenpyo(PI_ShaDataNo, udtSha, PO_ErrMsg, False)
             If rtn <> 0 Then
-                If rtn = CommonDefinitions.Com01Err.Inv Then
-                    RtnValue = CommonDefinitions.Com01Err.Inv
+                If rtn = Com01Def.Com01Err.Inv Then
+                    RtnValue = Com01Def.Com01Err.Inv
                     PO_ErrMsg = "支払データ登録後に同時相殺処理をするまでの間に、他端末もしくは自端末で" & vbCrLf _
                               & "当該の支払データが削除されました。"
                 End If
@@ -658,8 +658,8 @@ Ret:
             '読み込んだ情報を入金クラスフィールドにセット
             rtn = MakeNykData_From_ShaData(udtSha, m_NykNew, PO_ErrMsg, PI_TokskCd)
             If rtn <> 0 Then
-                If rtn = CommonDefinitions.Com01Err.Inv Then
-                    RtnValue = CommonDefinitions.Com01Err.Inv
+                If rtn = Com01Def.Com01Err.Inv Then
+                    RtnValue = Com01Def.Com01Err.Inv
                     PO_ErrMsg = "支払データ登録後に同時相殺処理をするまでの間に、他端末もしくは自端末で" & vbCrLf _
                               & "得意先コード＝ " & PI_TokskCd & " の支払明細が全て削除されました。"
                 End If
@@ -685,7 +685,7 @@ Ret:
         Const FUNCTION_NAME As String = "Read_D16_URI_KESI"
         Dim RtnValue As Integer = -255
 
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As New StringBuilder
         Dim udtDs As DataSet = Nothing
         Dim dr As DataRow
@@ -716,17 +716,17 @@ Ret:
             strSQL.AppendLine("   D16.NYUKN_DATA_NO = " & PI_NykDataNo & ") ")
             strSQL.AppendLine("WHERE ")
             ' Single quotes are doubled so the company code stays one SQL string literal.
-            strSQL.AppendLine(" D12.KAISYA_CD = '" & Replace(AccountingHelper.gstrKaiCd, "'", "''") & "' ")
+            strSQL.AppendLine(" D12.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             strSQL.AppendLine("GROUP BY ")
             ' Grouping by DATA_NO and CNTER yields one row per sales slip.
             strSQL.AppendLine(" D11.DATA_NO, D11.CNTER ")
 
             udtDs = New DataSet
-            rtn = AccountingHelper.gcnnMain.ExecuteAdapter(strSQL.ToString, udtDs, "")
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, udtDs, "")
             If rtn <> 0 Then
                 ' An Inv result is passed back with no message; other failures set a message.
-                If rtn = CommonDefinitions.Com01Err.Inv Then
-                    RtnValue = CommonDefinitions.Com01Err.Inv
+                If rtn = Com01Def.Com01Err.Inv Then
+                    RtnValue = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "売上消込データの読み込みに失敗しました。"
                 End If
@@ -776,18 +776,18 @@ Ret:
     ''' <summary>
     ''' Returns an empty string for any account type other than the two listed.
     ''' </summary>
-    Private Function GetKozaSyuNm(ByVal PI_KozaSyu As FormDefs.genmKozaSyu) As String
+    Private Function GetKozaSyuNm(ByVal PI_KozaSyu As FKDef.genmKozaSyu) As String
         Select Case PI_KozaSyu
-            Case FormDefs.genmKozaSyu.Futu
+            Case FKDef.genmKozaSyu.Futu
                 Return "普通"
-            Case FormDefs.genmKozaSyu.Toza
+            Case FKDef.genmKozaSyu.Toza
                 Return "当座"
             Case Else
                 Return ""
         End Select
     End Function
 
-    Private Sub SetTougetuKaisyuLabelText(ByVal PI_NyuDenSyuFl As FormDefs.genmNyuShaDenSyuFl _
+    Private Sub SetTougetuKaisyuLabelText(ByVal PI_NyuDenSyuFl As FKDef.genmNyuShaDenSyuFl _
                                              , ByVal PI_TougetuKaisyu_Other As Decimal _
                                              , ByVal PI_MyDenpyoKin As Decimal)
 
@@ -795,9 +795,9 @@ Ret:
         ' this slip's amount. With 50000 from other slips and 10000 on this slip, Maeuke shows
         ' 50000 and the rest show 60000.
         Select Case PI_NyuDenSyuFl
-            Case FormDefs.genmNyuShaDenSyuFl.Maeuke
+            Case FKDef.genmNyuShaDenSyuFl.Maeuke
                 SetNumericLabelText(lblTougetuKaisyu, PI_TougetuKaisyu_Other)
-            Case FormDefs.genmNyuShaDenSyuFl.MaeFuri
+            Case FKDef.genmNyuShaDenSyuFl.MaeFuri
                 SetNumericLabelText(lblTougetuKaisyu, PI_TougetuKaisyu_Other + PI_MyDenpyoKin)
             Case Else
                 SetNumericLabelText(lblTougetuKaisyu, PI_TougetuKaisyu_Other + PI_MyDenpyoKin)

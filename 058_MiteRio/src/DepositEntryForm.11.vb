@@ -1,5 +1,5 @@
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "フィールド定義"
 #End Region
@@ -207,8 +207,8 @@ Partial Public Class DepositEntryForm
 
 
                 'Status（入力者、担当者）
-                If AccountingHelper.gunyINP_TAN_KBN = FormDefs.genmInpTanKbn.Login Then
-                    .TAN_CD = AccountingHelper.gstrInpMan
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Login Then
+                    .TAN_CD = FK01.gstrInpMan
                 Else
                     .TAN_CD = Trim(m_Toksk.EIG_TNT_CD)
                 End If
@@ -220,7 +220,7 @@ Partial Public Class DepositEntryForm
                 Else
                     ' The found employee is read from a shared result after the search, so this
                     ' must directly follow FK02_Search_Tanto.
-                    m_Tanto = AccountDataTypes.gusrFK02_Tanto
+                    m_Tanto = FK02.gusrFK02_Tanto
                 End If
                 .TAN_RM = m_Tanto.TAN_RM
                 .BUKA_CD = m_Tanto.BUKA_CD
@@ -327,7 +327,7 @@ Partial Public Class DepositEntryForm
                                          ByRef PO_ErrMsg As String, _
                                          Optional PI_JogaiNykDataNo As Integer = 0) As Integer
         Dim iRet As Integer = -255
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
         Dim strMonSimYmd As String = ""
@@ -368,14 +368,14 @@ Partial Public Class DepositEntryForm
                 strSQL.AppendLine("   R11.DATA_NO = " & PI_JogaiNykDataNo & " ")
                 strSQL.AppendLine(" )) AND ")  '除外するデータNoの指定がある場合は除外
             End If
-            strSQL.AppendLine(" R11.KAISYA_CD = '" & AccountingHelper.gstrKaiCd & "' ")
+            strSQL.AppendLine(" R11.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             ds = New DataSet
             rtn = gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
-            If rtn <> CommonDefinitions.Com01Err.Suc Then
+            If rtn <> Com01Def.Com01Err.Ok Then
                 ' No matching record counts as success and returns 0 with PO_Kin left at 0. Any
                 ' other failure returns -255 with a message.
-                If rtn = CommonDefinitions.Com01Err.Inv Then
+                If rtn = Com01Def.Com01Err.Inv Then
                     '該当レコードなし
                     iRet = 0
                 Else
@@ -437,7 +437,7 @@ Partial Public Class DepositEntryForm
                                        ByRef PO_ErrMsg As String) As Integer
 
         Dim iRet As Integer = -255
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As New System.Text.StringBuilder
         Dim ds As DataSet = Nothing
         Dim strKaisyuYmdFr As String '絞り込み用開始日
@@ -460,7 +460,7 @@ Partial Public Class DepositEntryForm
                 ' drop out despite the LEFT JOIN.
                 strSQL.AppendLine(" LEFT JOIN M32_TOKSK AS M32 ON ")
                 strSQL.AppendLine("  M32.TOKSK_CD = R13.SEQSK_CD AND ")
-                strSQL.AppendLine("  M32.KAISYA_CD = '" & AccountingHelper.gstrKaiCd & "'")
+                strSQL.AppendLine("  M32.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             End If
             strSQL.AppendLine("WHERE ")
             ' An empty billing code adds no filter, so every billing destination in the window is
@@ -489,12 +489,12 @@ Partial Public Class DepositEntryForm
             '基準日に合わせて絞り込み
             strSQL.AppendLine(" R13.KAISYU_YMD >= '" & Com06_DDto99(strKaisyuYmdFr) & "' AND ")
             strSQL.AppendLine(" R13.KAISYU_YMD <= '" & Com06_DDto99(strKaisyuYmdTo) & "' AND ")
-            strSQL.AppendLine(" R13.KAISYA_CD = '" & AccountingHelper.gstrKaiCd & "' ")
+            strSQL.AppendLine(" R13.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             ds = New DataSet
             rtn = gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
-            If rtn <> CommonDefinitions.Com01Err.Suc Then
-                If rtn = CommonDefinitions.Com01Err.Inv Then
+            If rtn <> Com01Def.Com01Err.Ok Then
+                If rtn = Com01Def.Com01Err.Inv Then
                     '該当レコードなし
                     iRet = 0
                 Else
@@ -552,9 +552,9 @@ Partial Public Class DepositEntryForm
         Dim iRet As Integer = -255
         Dim strErrMsg As String = ""
 
-        Dim dtgColStyles As ReferenceGrid.gtypFK05ColStyles = New ReferenceGrid.gtypFK05ColStyles
-        Dim SansyoLst As New List(Of ReferenceGrid.gtypFK05Data)
-        Dim sansyoRec As New ReferenceGrid.gtypFK05Data
+        Dim dtgColStyles As FK05.gtypFK05ColStyles = New FK05.gtypFK05ColStyles
+        Dim SansyoLst As New List(Of FK05.gtypFK05Data)
+        Dim sansyoRec As New FK05.gtypFK05Data
 
         Try
             ' PO_SelIdx starts at 0, so a failure before the dialog opens leaves it at 0.
@@ -628,7 +628,7 @@ Partial Public Class DepositEntryForm
                     ' Only 8-character dates are reformatted with slashes; other values are shown
                     ' as stored.
                     If sansyoRec.Fld_2.Length = 8 Then
-                        sansyoRec.Fld_2 = DateUtil.ToYMDFormat(sansyoRec.Fld_2, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
+                        sansyoRec.Fld_2 = Com06.ToYMDFormat(sansyoRec.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     sansyoRec.Fld_3 = NyknHd.TOKSK_RM
                     sansyoRec.Fld_4 = NyknHd.TAN_RM

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     '↓最初にセル内容を格納しておく
@@ -68,7 +68,7 @@ Partial Public Class DepositEntryForm
                             sDenku = "61F"
                     End Select
 
-                    nNewIndex = DenkuModule.FK07_GetDenkuIdx(m_Denku, sDenku.Trim)
+                    nNewIndex = FK07.FK07_GetDenkuIdx(m_Denku, sDenku.Trim)
 
                     ' Types missing from m_Denku are skipped without using up a line number. For
                     ' example, if settings 0, 2 and 5 are on and all three are found, LINE_NO is
@@ -96,7 +96,7 @@ Partial Public Class DepositEntryForm
                                 stBd.FUR_YMD = txtDenYmd.Text.Trim
                                 If stBd.FUR_YMD <> "" Then
 
-                                    Dim WkDate As Date = DateUtil.Com06_ToDate(stBd.FUR_YMD, DateUtil.DATESTR_TYPE.YMD)
+                                    Dim WkDate As Date = Com06.Com06_ToDate(stBd.FUR_YMD, Com06.DATESTR_TYPE.YMD)
 
                                     ' The due date is the receipt date plus the customer's note
                                     ' site in days. A site of 30 gives a date 30 days later,

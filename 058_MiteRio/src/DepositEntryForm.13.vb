@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.Model
 Imports GrapeCity.Win.Editors
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '帳票出力用パラメータ
 
@@ -57,10 +57,10 @@ Partial Public Class DepositEntryForm
             Dim strGaidoDenku As String
 
             '外貨振込収入額の円換算額求める
-            nGaikaFurikomi = TaxCalculator.COM07_RoundDecimal(PI_UriGokei_Gaika * PI_Rate, 0, m_Toksk.KNG_HSU_FL, False)
+            nGaikaFurikomi = Com07.COM07_RoundDecimal(PI_UriGokei_Gaika * PI_Rate, 0, m_Toksk.KNG_HSU_FL, False)
 
             '外貨振込手数料の円換算額求める
-            nGaikaFurikomiTesuryo = TaxCalculator.COM07_RoundDecimal(PI_GaiTesuryo * PI_Rate, 0, m_Toksk.KNG_HSU_FL, False)
+            nGaikaFurikomiTesuryo = Com07.COM07_RoundDecimal(PI_GaiTesuryo * PI_Rate, 0, m_Toksk.KNG_HSU_FL, False)
 
 
             '差額〖44302:外貨売上利益〗又は〖74302:外貨売上損失〗
@@ -91,7 +91,7 @@ Partial Public Class DepositEntryForm
                 Dim bDel As Boolean
 
                 ' 伝区コード
-                nDenkuIdx = DenkuModule.FK07_GetDenkuIdx(m_Denku, SHIHARAI_DENKU)
+                nDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, SHIHARAI_DENKU)
                 ' Records are scanned by their first row. Example: RowCount 10, DanSuu 2, RowAdd
                 ' on gives nRowCnt 7. Rows 0, 2, 4 and 6 are scanned, and a new record goes at row
                 ' 8, the trailing blank record.
@@ -141,7 +141,7 @@ Partial Public Class DepositEntryForm
                 Dim bDel As Boolean
 
                 ' 伝区コード
-                nDenkuIdx = DenkuModule.FK07_GetDenkuIdx(m_Denku, SHIHARAI_GAI_DENKU)
+                nDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, SHIHARAI_GAI_DENKU)
                 nRowCnt = spd1_Main.RowCount - 1 '（設定行数）
    
                 If m_GamenKyoka.RowAdd = True Then
@@ -188,7 +188,7 @@ Partial Public Class DepositEntryForm
                 Dim bDel As Boolean
 
                 ' 伝区コード
-                nDenkuIdx = DenkuModule.FK07_GetDenkuIdx(m_Denku, strGaidoDenku)
+                nDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, strGaidoDenku)
                 nRowCnt = spd1_Main.RowCount - 1 '（設定行数）
       
                 If m_GamenKyoka.RowAdd = True Then
@@ -389,7 +389,7 @@ Partial Public Class DepositEntryForm
 
                     '削除チェック解除
                     'ロックをかけない列の背景色設定
-                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = ControlDefs.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
 
                     '行単位のスプレッドロックチェック
                     SpdSetCellState_OneLine(PI_FirstRow, False)

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 #End Region
@@ -31,7 +31,7 @@ Partial Public Class DepositEntryForm
                 ' A record spans several sheet rows, so each cell is addressed as the record's
                 ' first row plus the field's Dan offset, in the field's Retu column.
                 Denku_Cd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_Denku).Dan, .Fld(COL_ID.Denku10_Denku).Retu)
-                DenkuModule.FK07_GetDenkuIdx(m_Denku, Denku_Cd)
+                FK07.FK07_GetDenkuIdx(m_Denku, Denku_Cd)
                 BUMON_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonCd).Dan, .Fld(COL_ID.Denku10_BumonCd).Retu)
                 Den_Ymd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.DenYmd).Dan, .Fld(COL_ID.DenYmd).Retu)
                 TEGATA_KIJITU = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.SiyoKijitu).Dan, .Fld(COL_ID.SiyoKijitu).Retu)
@@ -60,7 +60,7 @@ Partial Public Class DepositEntryForm
                         ' fill must stay before this one for a blank due date to be computed on a
                         ' new row.
                         If TEGATA_KIJITU = "" AndAlso Den_Ymd <> "" Then
-                            Dim wDate As Date = DateUtil.Com06_ToDate(Den_Ymd, DateUtil.DATESTR_TYPE.YMD)
+                            Dim wDate As Date = Com06.Com06_ToDate(Den_Ymd, Com06.DATESTR_TYPE.YMD)
                             ' The due date is the deposit date plus the customer's TEGATA_SITE in
                             ' days; a site of 0 gives a due date equal to the deposit date.
                             wDate = wDate.AddDays(m_Toksk.TEGATA_SITE)

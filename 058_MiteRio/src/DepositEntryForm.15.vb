@@ -8,7 +8,7 @@ Imports System.ComponentModel
 
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''-------------------------------------------------------------------------------
     ''　画面名称　　 ：入金入力
@@ -363,11 +363,11 @@ Partial Public Class DepositEntryForm
             ' The operation log is written before any check, so attempts that are later rejected
             ' are logged too.
             Dim wInfo As String = "請求先コード: " & txtTokskCd.Text & ", " & "伝票日付: " & txtDenYmd.Text.Trim()
-            AccountingHelper.FK01_WriteOpeLog("追加", wInfo)
+            FK01.FK01_WriteOpeLog("追加", wInfo)
 
 
             'スプレッド行削除チェック
-            If PI_IsDoujiSousai = False AndAlso m_Target.NYUDEN_SYU_FL <> FormDefs.genmNyuShaDenSyuFl.MaeFuri Then
+            If PI_IsDoujiSousai = False AndAlso m_Target.NYUDEN_SYU_FL <> FKDef.genmNyuShaDenSyuFl.MaeFuri Then
 
                 ' The automatic row-deletion check is skipped for offset detail entry and for
                 ' MaeFuri entries.
@@ -400,9 +400,9 @@ Partial Public Class DepositEntryForm
             '請求締チェック
             If Trim(m_Toksk.SEIQ_KAKUTEI_YMD) <> "" Then
 
-                Dim wstrSeiqKakuteiYmd As String = DateUtil.Com06_99toDD(m_Toksk.SEIQ_KAKUTEI_YMD)
+                Dim wstrSeiqKakuteiYmd As String = Com06.Com06_99toDD(m_Toksk.SEIQ_KAKUTEI_YMD)
                 Dim wstrDenYmd As String = txtSimeYmd.Text
-                Dim wstrDenYmdf As String = DateUtil.ToYMDFormat(txtSimeYmd.Text, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD)
+                Dim wstrDenYmdf As String = Com06.ToYMDFormat(txtSimeYmd.Text, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                 ' The dates are compared as strings, so both need the same fixed-width digit
                 ' layout for string order to match date order. A billing confirmation on or after
@@ -416,7 +416,7 @@ Partial Public Class DepositEntryForm
 
             If Trim(m_Toksk.SEIQ_SIM_YMD) <> "" Then
 
-                Dim wstrSeiqSimYmd As String = DateUtil.Com06_99toDD(m_Toksk.SEIQ_SIM_YMD)
+                Dim wstrSeiqSimYmd As String = Com06.Com06_99toDD(m_Toksk.SEIQ_SIM_YMD)
                 Dim wstrDenYmd As String = txtSimeYmd.Text
                 Dim wstrDenYmdf As String = txtSimeYmd.DisplayText
 
@@ -475,12 +475,12 @@ Partial Public Class DepositEntryForm
             '　条件：(1)前受登録じゃない
             '　　　：(2)外国フラグ = 0
             '----------------------------------------------------------------
-            If m_Target.NYUDEN_SYU_FL <> FormDefs.genmNyuShaDenSyuFl.Maeuke Then
+            If m_Target.NYUDEN_SYU_FL <> FKDef.genmNyuShaDenSyuFl.Maeuke Then
                 ' Simultaneous clearing is allowed only when all four hold: the entry kind is not
                 ' Maeuke, GAIKOKU_FL is 0, gunyUSE_NYUKN_KESI is Ari, and use permission exists
                 ' for _nykKsiPermissionKind.
                 If m_Toksk.GAIKOKU_FL = 0 Then
-                    If gunyUSE_NYUKN_KESI = FormDefs.genmKyokaKbn.Ari Then
+                    If gunyUSE_NYUKN_KESI = FKDef.genmKyokaKbn.Ari Then
                         If FK01_Kengen_CanUse(_nykKsiPermissionKind) = True Then
                             '同時消込を許諾
                             _allowSimultaneousDeposit = True

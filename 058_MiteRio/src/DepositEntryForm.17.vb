@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '================================================ＣＯＮＳＴ
 
@@ -91,14 +91,14 @@ Partial Public Class DepositEntryForm
                     ' the same fixed-width, year-first form.
                     If gunyINP_MIN_YMD > m_NykOld.DEN_YMD Then
                         PO_FocusCtl = txtDenYmd                    ' 項目の位置情報を返す
-                        PO_ErrMsg = "変更前データの入金日が入力可能年月日自(" & DateUtil.ToYMDFormat(gunyINP_MIN_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
+                        PO_ErrMsg = "変更前データの入金日が入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
                         Exit Try
                     End If
                 End If
                 If Trim(gunyINP_MAX_YMD) <> "" Then
                     If m_NykOld.DEN_YMD > gunyINP_MAX_YMD Then
                         PO_FocusCtl = txtDenYmd
-                        PO_ErrMsg = "変更前データの入金日が入力可能年月日至(" & DateUtil.ToYMDFormat(gunyINP_MAX_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
+                        PO_ErrMsg = "変更前データの入金日が入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
                         Exit Try
                     End If
                 End If
@@ -115,14 +115,14 @@ Partial Public Class DepositEntryForm
                 ' range bounds.
                 If gunyINP_MIN_YMD > txtDenYmd.Text Then
                     PO_FocusCtl = txtDenYmd                    ' 項目の位置情報を返す
-                    PO_ErrMsg = "入金日には、入力可能年月日自(" & DateUtil.ToYMDFormat(gunyINP_MIN_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "入金日には、入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If
             If Trim(gunyINP_MAX_YMD) <> "" Then                   '１．伝票日付が入力制限を満たしているか？
                 If txtDenYmd.Text > gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtDenYmd                    ' 項目の位置情報を返す
-                    PO_ErrMsg = "入金日には、入力可能年月日至(" & DateUtil.ToYMDFormat(gunyINP_MAX_YMD, DateUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "入金日には、入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If
@@ -157,7 +157,7 @@ Partial Public Class DepositEntryForm
 
                     ''マスタデータ取得
                     Dim DENKU_GET_IDX As Integer
-                    DENKU_GET_IDX = DenkuModule.FK07_GetDenkuIdx(m_Denku, m_NykNew.Bd(i).DENKU_CD)
+                    DENKU_GET_IDX = FK07.FK07_GetDenkuIdx(m_Denku, m_NykNew.Bd(i).DENKU_CD)
 
                     Dim KINGAKU As Boolean                                                                  '金額
                     With m_SpdInfo.Fld(7)
@@ -210,14 +210,14 @@ Partial Public Class DepositEntryForm
                     '------------------------------------------------------------------------
                     If (m_Mode = MyMode.AddMulti Or m_Mode = MyMode.EditMulti) AndAlso (m_NykNew.Bd(i).DENKU_CD = genmDenkuCd_618 AndAlso gunyKAIKEI_SOFT <> 0) Then
                         ''マスタデータ取得
-                        Dim tmpDenku() As DenkuModule.gtypFK07Denku = Nothing
+                        Dim tmpDenku() As FK07.gtypFK07Denku = Nothing
                         '(ALL)
                         Dim bumonLvl As String = "3"
                         Dim tmp_focus_cmbDenpyouKbn As Ctl_GcColorCombo = Nothing
                         Dim tmp_DENPYOU_KBN As String = ""
                         ' The code list is reloaded for every such line. If it holds no 318 entry,
                         ' no warning is shown.
-                        RtnCd2 = DenkuModule.FK07_SetDenkuLst(bumonLvl, tmpDenku, tmp_focus_cmbDenpyouKbn, tmp_DENPYOU_KBN, 1, "", False)
+                        RtnCd2 = FK07.FK07_SetDenkuLst(bumonLvl, tmpDenku, tmp_focus_cmbDenpyouKbn, tmp_DENPYOU_KBN, 1, "", False)
                         For tbl_idx As Integer = 0 To tmpDenku.Length - 1
                             If tmpDenku(tbl_idx).DENKU_CD = genmDenkuCd_318 Then
                                 ' The warning is skipped when the 318 code posts journal entries
@@ -441,10 +441,10 @@ Partial Public Class DepositEntryForm
                         ' rate taken for the deposit date and rounding set by the customer's flag.
                         Case genmDenkuCd_611, genmDenkuCd_681                                           ' 現金入金,現金移動
                             dBd.KAZEI_CD = gunyKAZEI_SIR_CD
-                            dBd.ZEIRIT = TaxRateModule.FK14_GetZeirit(_taxCategories, dBd.KAZEI_CD, txtDenYmd.Text)
+                            dBd.ZEIRIT = MDL_FK14.FK14_GetZeirit(_taxCategories, dBd.KAZEI_CD, txtDenYmd.Text)
                             Call COM07_CalcZeiOff(dBd.KIN,
                                                   dBd.ZEIRIT,
-                                                  TaxCalculator.TaxKind.Uti,
+                                                  Com07.TaxKind.Uti,
                                                   m_Toksk.TAX_HSU_FL,
                                                   dBd.ZEIOFF,
                                                   dBd.ZEI)
@@ -456,10 +456,10 @@ Partial Public Class DepositEntryForm
                             Else
                                 dBd.KAZEI_CD = gunyHIKZI_URI_CD
                             End If
-                            dBd.ZEIRIT = TaxRateModule.FK14_GetZeirit(_taxCategories, dBd.KAZEI_CD, txtDenYmd.Text)
+                            dBd.ZEIRIT = MDL_FK14.FK14_GetZeirit(_taxCategories, dBd.KAZEI_CD, txtDenYmd.Text)
                             Call COM07_CalcZeiOff(dBd.KIN,
                                                   dBd.ZEIRIT,
-                                                  TaxCalculator.TaxKind.Uti,
+                                                  Com07.TaxKind.Uti,
                                                   m_Toksk.TAX_HSU_FL,
                                                   dBd.ZEIOFF,
                                                   dBd.ZEI)

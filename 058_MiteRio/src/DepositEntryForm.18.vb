@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 #Region "バックグラウンド更新処理関連"
     ''' <summary>
     ''' Runs on the worker thread inside one transaction. bTrn stays True from BeginTrans until
@@ -17,7 +17,7 @@ Partial Public Class DepositEntryForm
 
         Try
             ' When BeginTrans fails, bTrn is still False, so Finally attempts no rollback.
-            nRet = AccountingHelper.gcnnMain.BeginTrans
+            nRet = FK01.gcnnMain.BeginTrans
             If nRet <> 0 Then
                 m_BgKousin.Result = bgKousinResult.Err
                 m_BgKousin.ErrMsg = "トランザクションの開始に失敗しました。"
@@ -50,7 +50,7 @@ Partial Public Class DepositEntryForm
                     '-----------------------------------------------------------------------------------------------------------------
                     '売上データから登録する入金の場合は、売上確定に入金伝票キーを登録する(入金伝票明細同様入金確定時更新)
                     '-----------------------------------------------------------------------------------------------------------------
-                    If m_Toksk.GAIKOKU_FL = FormDefs.genmGaikokuFl.Soto Then
+                    If m_Toksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto Then
                         With m_NykNew
                             nRet = _depositData.Delete_D16_URI_KESI(.KAISYA_CD, .DATA_NO, m_BgKousin.ErrMsg)
                         End With
@@ -113,7 +113,7 @@ Partial Public Class DepositEntryForm
                     '----------------------------------------------------------------------------
                     '売上データから登録する入金の場合は、売上確定に入金伝票キーを登録する(入金伝票明細同様入金確定時更新)
                     '----------------------------------------------------------------------------
-                    If m_Toksk.GAIKOKU_FL = FormDefs.genmGaikokuFl.Soto Then
+                    If m_Toksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto Then
                         With m_NykNew
                             nRet = _depositData.Delete_D16_URI_KESI(.KAISYA_CD, .DATA_NO, m_BgKousin.ErrMsg)
                         End With
@@ -156,7 +156,7 @@ Partial Public Class DepositEntryForm
             End Select
 
             '全てOKであればコミットする
-            AccountingHelper.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             bTrn = False
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this handler, not the method that threw, so the
@@ -169,7 +169,7 @@ Partial Public Class DepositEntryForm
             Exit Sub
         Finally
             If bTrn Then
-                AccountingHelper.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 bTrn = False
             End If
         End Try
@@ -271,11 +271,11 @@ Partial Public Class DepositEntryForm
                 .TargetExeNm = C_NYKKSI_EXENAME
             End With
 
-            AccountingHelper.FK01_FncToTopGamenEx(Me.Handle, "")
+            FK01.FK01_FncToTopGamenEx(Me.Handle, "")
             Me.Show()
 
             '個別入金消込のEXEPATH作成
-            Com05.Com05_PathBuild(AccountingHelper.gstrExeDirNm, C_NYKKSI_EXENAME, m_BgKick_WithWait.ExeFullPath)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_NYKKSI_EXENAME, m_BgKick_WithWait.ExeFullPath)
             If m_Mode = MyMode.EditMulti Then
                 strStopMsg = "入金修正時同時消込"
             Else
@@ -283,10 +283,10 @@ Partial Public Class DepositEntryForm
             End If
             ' Arguments are positional and space separated: company, input person, terminal,
             ' terminal name, this window handle, stop message, DATA_NO.
-            m_BgKick_WithWait.ExeCmdLine = AccountingHelper.gstrKaiCd & " " _
-                                         & AccountingHelper.gstrInpMan & " " _
-                                         & AccountingHelper.gstrTanmatu & " " _
-                                         & AccountingHelper.gstrTanmatuName & " " _
+            m_BgKick_WithWait.ExeCmdLine = FK01.gstrKaiCd & " " _
+                                         & FK01.gstrInpMan & " " _
+                                         & FK01.gstrTanmatu & " " _
+                                         & FK01.gstrTanmatuName & " " _
                                          & CStr(CType(Me.Handle, Integer)) & " " _
                                          & strStopMsg & " " _
                                          & CStr(m_NykNew.DATA_NO)
@@ -296,7 +296,7 @@ Partial Public Class DepositEntryForm
             If nRet <> 0 Then
                 Exit Try
             End If
-            nRet = AccountingHelper.FK01_FncEntry_PGID(m_BgKick_WithWait.TargetPgId, strStopPgId, strStopPgNm, PO_ErrMsg, False)
+            nRet = FK01.FK01_FncEntry_PGID(m_BgKick_WithWait.TargetPgId, strStopPgId, strStopPgNm, PO_ErrMsg, False)
 
             If nRet <> 0 Then
                 ' A positive return means another program blocks the entry and strStopPgNm names
@@ -353,11 +353,11 @@ Partial Public Class DepositEntryForm
                     .TargetExeNm = C_SHAINP_EXENAME
                     .DoujiSousaiIdx = 0
                     '支払入力のEXEPATH作成
-                    Com05.Com05_PathBuild(AccountingHelper.gstrExeDirNm, C_SHAINP_EXENAME, m_BgKick_WithWait.ExeFullPath)
-                    .ExeCmdLine = AccountingHelper.gstrKaiCd & " " _
-                                & AccountingHelper.gstrInpMan & " " _
-                                & AccountingHelper.gstrTanmatu & " " _
-                                & AccountingHelper.gstrTanmatuName & " " _
+                    Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_SHAINP_EXENAME, m_BgKick_WithWait.ExeFullPath)
+                    .ExeCmdLine = FK01.gstrKaiCd & " " _
+                                & FK01.gstrInpMan & " " _
+                                & FK01.gstrTanmatu & " " _
+                                & FK01.gstrTanmatuName & " " _
                                 & CType(Me.Handle, Integer) & " " _
                                 & "入金同時支払相殺 " _
                                 & CStr(m_NykNew.DATA_NO)
@@ -370,7 +370,7 @@ Partial Public Class DepositEntryForm
                 Do While .DoujiSousaiIdx <= m_DoujiSousai.Length - 2
                     .DoujiSousaiIdx += 1
 
-                    AccountingHelper.FK01_FncToTopGamenEx(Me.Handle, "")
+                    FK01.FK01_FncToTopGamenEx(Me.Handle, "")
                     Me.Show()
 
                     nRet = CheckHyojiPG(.TargetPgId, .TargetPgNm, "同時相殺処理", PO_ErrMsg)
@@ -380,7 +380,7 @@ Partial Public Class DepositEntryForm
                         .DoujiSousaiIdx = 256
                         Exit Try
                     End If
-                    nRet = AccountingHelper.FK01_FncEntry_PGID(.TargetPgId, strStopPgId, strStopPgNm, PO_ErrMsg, False)
+                    nRet = FK01.FK01_FncEntry_PGID(.TargetPgId, strStopPgId, strStopPgNm, PO_ErrMsg, False)
 
                     If nRet <> 0 Then
                         If nRet > 0 Then
@@ -437,7 +437,7 @@ Partial Public Class DepositEntryForm
         Try
             PO_ErrMsg = ""
             Do
-                nRet = AccountingHelper.FK01_FncCheckHyojiPG(PI_TargetPgId, wHandle, PO_ErrMsg)
+                nRet = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, wHandle, PO_ErrMsg)
                 If nRet = 0 Then
                     CheckHyojiPG = 0
                     Exit Try
@@ -445,7 +445,7 @@ Partial Public Class DepositEntryForm
                 If nRet <> 15 Then
                     Exit Do
                 End If
-                If AccountingHelper.FK01_FncToTopGamen(wHandle, PO_ErrMsg) < 0 Then
+                If FK01.FK01_FncToTopGamen(wHandle, PO_ErrMsg) < 0 Then
                     Exit Try
                 End If
                 ' Without a processing name the user only gets a notice and the check fails with
@@ -527,7 +527,7 @@ Partial Public Class DepositEntryForm
                Not m_BgKick_WithWait.IsKickOk Then
                 m_BgKick_WithWait.IsKickOk = False
                 m_BgKick_WithWait.IsEntryOk = False
-                AccountingHelper.FK01_FncClear_PGID(m_BgKick_WithWait.TargetPgId, strTmpErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick_WithWait.TargetPgId, strTmpErrMsg)
                 If m_BgKick_WithWait.TaskType = bgKickType.KickSha Then
                     Exit Try
                 Else
@@ -621,7 +621,7 @@ Partial Public Class DepositEntryForm
                             ' Unless numbering is by input, the next slip number is prefilled as
                             ' the saved number plus one (1200 gives 1201). Modified is cleared so
                             ' the prefill does not count as a user edit.
-                            If m_Saiban.SAIBANHOU <> FormDefs.genmSaibanHou.Nyuryoku Then
+                            If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                                 If m_BgKousin.Result = bgKousinResult.Ok Then
                                     With txtDenNo
                                         .Text = CStr(m_NykNew.DEN_NO + 1)
@@ -658,7 +658,7 @@ Partial Public Class DepositEntryForm
                                 stFrame.GetMethod.Name
             Exit Try
         Finally
-            AccountingHelper.FK01_FncToTopGamenEx(Me.Handle, "")
+            FK01.FK01_FncToTopGamenEx(Me.Handle, "")
             Me.Show()
 
             Me.Enabled = True

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region
@@ -174,7 +174,7 @@ ProcEnd:
     Private Function ReadPgHandle(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
         Dim cmdSQL As String
         Dim dtlist As DataSet = Nothing
-        Dim r As CommonDefinitions.Com01Err
+        Dim r As Com01Def.Com01Err
 
         ' Preset so that every early exit and every exception reports failure.
         ReadPgHandle = -255
@@ -195,14 +195,14 @@ ProcEnd:
             cmdSQL += " HWND <> 0 AND "
             ' Single quotes are doubled so each value stays inside its SQL string literal.
             cmdSQL += " PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            cmdSQL += " TANID = '" & Replace(AccountingHelper.gstrTanmatu, "'", "''") & "' AND "
-            cmdSQL += " KAISYA_CD = '" & Replace(AccountingHelper.gstrKaiCd, "'", "''") & "' "
+            cmdSQL += " TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            cmdSQL += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             dtlist = New DataSet
             'データリーダー
-            r = AccountingHelper.gcnnMain.ExecuteAdapter(cmdSQL, dtlist, "")
+            r = FK01.gcnnMain.ExecuteAdapter(cmdSQL, dtlist, "")
 
             If r <> 0 Then
-                If r = CommonDefinitions.Com01Err.Inv Then
+                If r = Com01Def.Com01Err.Inv Then
                     ReadPgHandle = 15
                 Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
@@ -307,7 +307,7 @@ ProcEnd:
             'タグが設定されているアイテムについては画面遷移
             If Not clickMenuItem.Tag Is Nothing Then
                 Me.Cursor = Cursors.WaitCursor
-                AccountingHelper.FK01_OpenPg(CStr(clickMenuItem.Tag))
+                FK01.FK01_OpenPg(CStr(clickMenuItem.Tag))
                 ' Blocks the UI thread for one second while keeping the wait cursor.
                 System.Threading.Thread.Sleep(1000)
                 Me.Cursor = Cursors.Default
@@ -387,7 +387,7 @@ ProcEnd:
                     ' Hyoji_ItemValue is indexed in parallel with Hyoji_ItemName, so both must
                     ' have the same length.
                     Dim strKeyHyoji As String = .Hyoji_ItemName(intCnt)
-                    If gunyHYOJI_SETTEI_TANTO = FormDefs.genmKyokaKbn.Ari Then
+                    If gunyHYOJI_SETTEI_TANTO = FKDef.genmKyokaKbn.Ari Then
                         'ユーザ単位で運用情報に書き込む(許可の場合)
                         FK01_WriteUnyoInfo("D71", gstrInpMan, strKeyHyoji, If(bolValueHyoji = True, "1", "0"), "", True, True, "", "", "", "")
                     Else
@@ -475,7 +475,7 @@ ProcEnd:
         Try
             With MDL_Main.g_Settei
                 '各種管理データ表示の有無
-                If gunyHYOJI_SETTEI_TANTO = FormDefs.genmKyokaKbn.Ari Then
+                If gunyHYOJI_SETTEI_TANTO = FKDef.genmKyokaKbn.Ari Then
                     Call FK01_GetUnyoInfo("D71", gstrInpMan, "", windowInfologicList, strErrmessage, "")
                 Else
                     ' Uses the same user-or-"9999" choice that ChangeFromSettei_Hyoji writes with.
@@ -567,7 +567,7 @@ ProcEnd:
             End If
 
             'DBにない伝票があれば、そこの合計は現在の残高
-            If m_Target.NYUDEN_SYU_FL = 0 OrElse m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.MaeFuri Then
+            If m_Target.NYUDEN_SYU_FL = 0 OrElse m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
                 ' CDec throws if the label is not numeric, for example when it is empty, and the
                 ' error is shown.
                 usrSaiken.UrikkZan -= CDec(TotalAmountLabel.Text)
@@ -607,11 +607,11 @@ Next_i:
             usrSaiken.UrikkSaiken = usrSaiken.UrikkZan + usrSaiken.MiotiUkete
 
             ' Maeuke adds the screen total to MukeZan; MaeFuri below subtracts it.
-            If m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.Maeuke Then
+            If m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.Maeuke Then
                 usrSaiken.MukeZan += CDec(TotalAmountLabel.Text)
             End If
 
-            If m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.MaeFuri Then
+            If m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
                 usrSaiken.MukeZan -= CDec(TotalAmountLabel.Text)
             End If
 

@@ -5,7 +5,7 @@ Imports MiteRio.MDL_Main
 
 Partial Public Class DepositEntryForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "書式変更処理で使用するコントロール(SetNrmCtlProperty)"
     'KeyDown
@@ -389,13 +389,13 @@ Partial Public Class DepositEntryForm
             End If
 
             '得意先マスタの操作権
-            nRet = FK01_GetKengen(C_TOKMST_PGID, AccountingHelper.gstrInpMan, m_nKyokaKbn_TokMst, strErrMsg)
+            nRet = FK01_GetKengen(C_TOKMST_PGID, FK01.gstrInpMan, m_nKyokaKbn_TokMst, strErrMsg)
             If nRet <> C_OK Then Exit Try
             '車輌入力の操作権
-            nRet = FK01_GetKengen(C_SHAINP_PGID, AccountingHelper.gstrInpMan, _shaInpPermissionKind, strErrMsg)
+            nRet = FK01_GetKengen(C_SHAINP_PGID, FK01.gstrInpMan, _shaInpPermissionKind, strErrMsg)
             If nRet <> C_OK Then Exit Try
             '入金消込作業(概算)の操作権
-            nRet = FK01_GetKengen(C_NYKKSI_PGID, AccountingHelper.gstrInpMan, _nykKsiPermissionKind, strErrMsg)
+            nRet = FK01_GetKengen(C_NYKKSI_PGID, FK01.gstrInpMan, _nykKsiPermissionKind, strErrMsg)
             If nRet <> C_OK Then Exit Try
 
             'スキップしたヘッダー項目の初期値設定(Clrで済むものは各SubMode‥、Setで済むものはここでセット)

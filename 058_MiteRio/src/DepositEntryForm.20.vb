@@ -5,7 +5,7 @@ Imports System.Text
 
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 
@@ -42,11 +42,11 @@ Partial Public Class DepositEntryForm
 
     Private Structure typTarget
         Dim DATA_NO As Integer
-        Dim NYUDEN_SYU_FL As FormDefs.genmNyuShaDenSyuFl
+        Dim NYUDEN_SYU_FL As FKDef.genmNyuShaDenSyuFl
 
         Public Sub Initialize()
             DATA_NO = 0
-            NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.Normal
+            NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.Normal
         End Sub
     End Structure
 
@@ -237,20 +237,20 @@ Partial Public Class DepositEntryForm
                 ' Single quotes are doubled before the values go into the SQL literals, and the
                 ' search stays within the current company.
                 sql.AppendLine("DEN_NO < '" & Replace(nowLast_DenNo, "'", "''") & "' AND ")
-                sql.AppendLine("KAISYA_CD = '" & Replace(AccountingHelper.gstrKaiCd, "'", "''") & "' ")
+                sql.AppendLine("KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
                 sql.AppendLine("ORDER BY ")
                 sql.AppendLine("DEN_NO DESC ")
 
                 ds = New DataSet
-                Select Case AccountingHelper.gcnnMain.ExecuteAdapter(sql.ToString, ds, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                Select Case FK01.gcnnMain.ExecuteAdapter(sql.ToString, ds, "")
+                    Case Com01Def.Com01Err.Ok
                         ' Only the first row is read. With DESC ordering, that row is the nearest
                         ' slip number below the current one.
                         target_DenNo = ds.Tables(0).Rows(0)("DEN_NO")
 
                     ' A result of Inv is reported as already being on the first slip, and the
                     ' screen is left unchanged.
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         sErrMsg = "一番前の伝票です。"
                         ' Exit Sub inside Try still runs Finally, so the message set just above is
                         ' shown there rather than lost.
@@ -272,18 +272,18 @@ Partial Public Class DepositEntryForm
                 sql.AppendLine("D71_NYUKN_HD ")
                 sql.AppendLine("WHERE ")
                 sql.AppendLine("DEN_NO > '" & Replace(nowLast_DenNo, "'", "''") & "' AND ")
-                sql.AppendLine("KAISYA_CD = '" & Replace(AccountingHelper.gstrKaiCd, "'", "''") & "' ")
+                sql.AppendLine("KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
                 sql.AppendLine("ORDER BY ")
                 sql.AppendLine("DEN_NO ASC ")
 
                 ds = New DataSet
-                Select Case AccountingHelper.gcnnMain.ExecuteAdapter(sql.ToString, ds, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                Select Case FK01.gcnnMain.ExecuteAdapter(sql.ToString, ds, "")
+                    Case Com01Def.Com01Err.Ok
                         ' With ASC ordering, the first row is the nearest slip number above the
                         ' current one.
                         target_DenNo = ds.Tables(0).Rows(0)("DEN_NO")
 
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         sErrMsg = "一番後の伝票です。"
                         Exit Sub
 

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 #End Region '定数定義
@@ -81,7 +81,7 @@ Partial Public Class DepositEntryForm
     'GrapeCity.Win.Editors.GcComboBox の KeyDown後処理
     Private Sub cboUnEditableFirstBlank_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cboEditor_Koza.KeyDown
         ' While the list is dropped down, Delete and Back are left to the list.
-        If ControlDefs.GetCustomControlIsDroppedDown(sender) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Sub
 
         Select Case e.KeyCode
             Case Keys.Delete, Keys.Back
@@ -124,7 +124,7 @@ Partial Public Class DepositEntryForm
                         If Trim(txtDenNo.Text) = "" Then
                             nRtn = DepositLookup.ShowSansyo(Me, dt, False, False, DepositLookup.genmFK03NykInitialCond_LogData.OutOfUse)
                             ' Called after every lookup, whether or not a slip was picked.
-                            AccountingHelper.FK01_FncToTopGamen(Me.Handle, "")
+                            FK01.FK01_FncToTopGamen(Me.Handle, "")
                             If nRtn = 0 Then
                                 With dt(0)
                                     txtDenNo.Text = .DEN_NO
@@ -161,7 +161,7 @@ Partial Public Class DepositEntryForm
                         e.Handled = True
                         ' In modes other than EditSingle and DeleteSingle, Enter only moves focus:
                         ' forward, or backward with Shift.
-                        FocusHelper.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
+                        Com09.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
 
                 End Select
 
@@ -172,7 +172,7 @@ Partial Public Class DepositEntryForm
 
                 e.Handled = True
                 nRtn = DepositLookup.ShowSansyo(Me, dt, False, False, DepositLookup.genmFK03NykInitialCond_LogData.OutOfUse)
-                AccountingHelper.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
                 If nRtn = 0 Then
                     txtDenNo.Text = dt(0).DEN_NO
                     txtDenNo.Modified = False
@@ -301,7 +301,7 @@ Partial Public Class DepositEntryForm
         ' permitted to use.
         If txtTokskCd.Text.Trim <> "" Then
             '権限がなければ何もしない
-            If AccountingHelper.FK01_Kengen_CanUse(m_nKyokaKbn_TokMst) Then
+            If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_TokMst) Then
                 KickMstExe_NoWait("得意先登録", C_TOKMST_PGID, C_TOKMST_EXENAME, txtTokskCd.Text.Trim)
             Else
                 Exit Sub
@@ -320,7 +320,7 @@ Partial Public Class DepositEntryForm
             Case Keys.F3
                 '権限がなければ何もしない
                 If txtTokskCd.Text.Trim = "" Then
-                ElseIf AccountingHelper.FK01_Kengen_CanUse(m_nKyokaKbn_TokMst) Then
+                ElseIf FK01.FK01_Kengen_CanUse(m_nKyokaKbn_TokMst) Then
                     e.Handled = True
                     KickMstExe_NoWait("得意先登録", C_TOKMST_PGID, C_TOKMST_EXENAME, txtTokskCd.Text.Trim)
                 End If
@@ -334,10 +334,10 @@ Partial Public Class DepositEntryForm
                     txtTokskCd_Validating(sender, Nothing)
                     If Trim(txtTokskCd.Text) = "" Then
                         'マスタ検索画面の呼出し
-                        AccountDataTypes.gusrFK02_TokskCdTop = BfTokskCd
-                        If AccountDataTypes.FK02_Search_Seqsk(txtTokskCd.Text, True _
-                        , AccountDataTypes.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 _
-                        AndAlso GetTokskStruct(AccountDataTypes.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                        FK02.gusrFK02_TokskCdTop = BfTokskCd
+                        If FK02.FK02_Search_Seqsk(txtTokskCd.Text, True _
+                        , FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 _
+                        AndAlso GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
 
                             '参照された得意先コードを設定
                             With m_Toksk
@@ -361,7 +361,7 @@ Partial Public Class DepositEntryForm
                 ' every other mode it moves focus forward, or backward with Shift.
                 If Not e.Handled Then
                     e.Handled = True
-                    FocusHelper.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
                 End If
 
             Case Keys.Space, Keys.F4
@@ -371,12 +371,12 @@ Partial Public Class DepositEntryForm
                 e.Handled = True
 
                 'マスタ検索画面の呼出し
-                AccountDataTypes.gusrFK02_TokskCdTop = BfTokskCd
+                FK02.gusrFK02_TokskCdTop = BfTokskCd
                 ' A nonzero return leaves the field and the add-mode controls unchanged.
-                If AccountDataTypes.FK02_Search_Seqsk(txtTokskCd.Text, True _
-                , AccountDataTypes.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) <> 0 Then Exit Sub
+                If FK02.FK02_Search_Seqsk(txtTokskCd.Text, True _
+                , FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) <> 0 Then Exit Sub
 
-                If GetTokskStruct(AccountDataTypes.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
 
                     '参照された得意先コードを設定
                     With m_Toksk
@@ -418,13 +418,13 @@ Partial Public Class DepositEntryForm
                 txtTokskCd.Text = ""
                 lblTokskNm.Text = ""
                 '明細部−貸方項目−科目に 入金伝票種類(例：前受/見越) をセット
-                Set_radNyuDenSyuFl(FormDefs.genmNyuShaDenSyuFl.Normal)
+                Set_radNyuDenSyuFl(FKDef.genmNyuShaDenSyuFl.Normal)
             End If
         Else
             txtTokskCd.Text = ""
             lblTokskNm.Text = ""
             '明細部−貸方項目−科目に 入金伝票種類(例：前受/見越) をセット
-            Set_radNyuDenSyuFl(FormDefs.genmNyuShaDenSyuFl.Normal)
+            Set_radNyuDenSyuFl(FKDef.genmNyuShaDenSyuFl.Normal)
 
         End If
 
@@ -441,13 +441,13 @@ Partial Public Class DepositEntryForm
         ' Normal.
         Select Case True
             Case DepositTypeReceipt.Checked
-                m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.Maeuke
+                m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.Maeuke
 
             Case radNyuDenSyuFl_MaeFuri.Checked
-                m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.MaeFuri
+                m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.MaeFuri
 
             Case Else
-                m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.Normal
+                m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.Normal
 
         End Select
 
@@ -466,7 +466,7 @@ Partial Public Class DepositEntryForm
                     EnterAddModeDetail()
                 Else
                     e.Handled = True
-                    FocusHelper.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
+                    Com09.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
                 End If
 
         End Select
@@ -482,7 +482,7 @@ Partial Public Class DepositEntryForm
         If Trim(txtDenYmd.Text) <> "" Then
 
             '伝票日付から締日を算出する
-            If AccountingHelper.FK01_CalcSimeYmd(txtDenYmd.Text _
+            If FK01.FK01_CalcSimeYmd(txtDenYmd.Text _
                                 , m_Toksk.SIME_TYPE _
                                 , m_SimeYmdChkArgs.SIME_YMD _
                                 , m_SimeYmdChkArgs.KET_MD, sSubMsg _
@@ -497,7 +497,7 @@ Partial Public Class DepositEntryForm
             If CurrencyLabel.Text <> "JPY" Then
 
                 ' The rate is looked up for the currency shown and the slip date.
-                Dim kskDt As Decimal = ExchangeRateModule.FK25_GetRate(CurrencyLabel.Text, txtDenYmd.Text)
+                Dim kskDt As Decimal = MDL_FK25.FK25_GetRate(CurrencyLabel.Text, txtDenYmd.Text)
 
                 'レートが違う場合
                 If txtRate.Value <> kskDt Then
@@ -546,7 +546,7 @@ Partial Public Class DepositEntryForm
 
         ' The collection method for the entered closing date is shown in the help label. On a
         ' check failure the error text is shown instead.
-        nRtn = AccountingHelper.FK01_CheckSimeYmd(txtSimeYmd.Text, m_SimeYmdChkArgs, "", sSetumei, sMsg)
+        nRtn = FK01.FK01_CheckSimeYmd(txtSimeYmd.Text, m_SimeYmdChkArgs, "", sSetumei, sMsg)
 
         If nRtn = 0 Then
             If sSetumei.Trim = "" Then
@@ -602,14 +602,14 @@ Partial Public Class DepositEntryForm
 
                 e.Handled = True
 
-                If AccountDataTypes.FK02_Search_Tanto(txtTanCd.Text, True _
-                                    , AccountDataTypes.SirskUseKind.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, True _
+                                    , FK02.SirskUseKind.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then
                     Exit Sub
                 End If
 
                 ' The update button is enabled only when the chosen code differs from the one
                 ' already in the field.
-                If txtTanCd.Text <> AccountDataTypes.gusrFK02_Tanto.TAN_CD Then
+                If txtTanCd.Text <> FK02.gusrFK02_Tanto.TAN_CD Then
                     'ボタン制御(更新ボタンを使用可にする)
                     '更新処理対象変更(システム日付の制御のため)
                     ChangeKosinBtnStateToCanUse()
@@ -618,7 +618,7 @@ Partial Public Class DepositEntryForm
                 'txtTanCd_Validating内で処理していた下記項目の設定処理をFK02_Search_Tanto()の後へ
                 'コードのGotFocus用の設定
                 '受け取り
-                m_Tanto = AccountDataTypes.gusrFK02_Tanto
+                m_Tanto = FK02.gusrFK02_Tanto
 
                 With m_Tanto
                     txtTanCd.Text = .TAN_CD
@@ -629,7 +629,7 @@ Partial Public Class DepositEntryForm
 
             Case Keys.Enter
                 e.Handled = True
-                FocusHelper.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
+                Com09.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
 
             Case Else
 
@@ -647,10 +647,10 @@ Partial Public Class DepositEntryForm
 
             ' Unlike the Space/F4 search, this runs without the search window and without the
             ' business-unit code.
-            If AccountDataTypes.FK02_Search_Tanto(txtTanCd.Text, False, AccountDataTypes.SirskUseKind.SiyoOn, "", "") = 0 Then
+            If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.SirskUseKind.SiyoOn, "", "") = 0 Then
                 'コードのGotFocus用の設定
                 '受け取り
-                m_Tanto = AccountDataTypes.gusrFK02_Tanto
+                m_Tanto = FK02.gusrFK02_Tanto
 
                 With m_Tanto
                     txtTanCd.Text = .TAN_CD
@@ -683,19 +683,19 @@ Partial Public Class DepositEntryForm
                 If txtTekiCd.ReadOnly Then Exit Sub
 
                 e.Handled = True
-                If AccountDataTypes.FK02_Search_Tekiyou(txtTekiCd.Text, True) <> 0 Then
+                If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, True) <> 0 Then
                     Exit Sub
                 End If
 
                 ' The update button is enabled only when the chosen code differs from the one
                 ' already in the field.
-                If txtTekiCd.Text <> AccountDataTypes.gusrFK02_Tekiyou.TEKI_CD Then
+                If txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
                     'ボタン制御(更新ボタンを使用可にする)
                     '更新処理対象変更(システム日付の制御のため)
                     ChangeKosinBtnStateToCanUse()
                 End If
 
-                With AccountDataTypes.gusrFK02_Tekiyou
+                With FK02.gusrFK02_Tekiyou
                     txtTekiCd.Text = .TEKI_CD
                     txtTekiCd.Modified = False
                     txtTekiNm1.Text = .TEKI_NM1
@@ -703,7 +703,7 @@ Partial Public Class DepositEntryForm
                 End With
             Case Keys.Enter
                 e.Handled = True
-                FocusHelper.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
+                Com09.SetFocusToNextControl(Me, sender, e.Shift = False, DirectCast(sender, System.Windows.Forms.Control).TabStop, True)
 
         End Select
 
@@ -716,8 +716,8 @@ Partial Public Class DepositEntryForm
         ' An empty code leaves the description names as they are. Only an unknown code clears
         ' them.
         If txtTekiCd.Text <> "" Then
-            If AccountDataTypes.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
-                With AccountDataTypes.gusrFK02_Tekiyou
+            If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
+                With FK02.gusrFK02_Tekiyou
                     txtTekiCd.Text = .TEKI_CD
                     txtTekiNm1.Text = .TEKI_NM1
                     txtTekiNm2.Text = .TEKI_NM2

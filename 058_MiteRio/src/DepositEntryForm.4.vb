@@ -1,5 +1,5 @@
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '///////////////////////////////////////////////////////////////////////////
     '// 定数定義
@@ -86,7 +86,7 @@ Partial Public Class DepositEntryForm
             End If
 
             '【仕様変更】 20200206 -- 戻った際に次のコントロールへフォーカスを移す
-            Call FocusHelper.SetFocusToNextControl(Me, Me.btnUriDenSelect, True, True, True)
+            Call Com09.SetFocusToNextControl(Me, Me.btnUriDenSelect, True, True, True)
 
         Catch ex As Exception
             '例外が発生した時の処理
@@ -173,7 +173,7 @@ Partial Public Class DepositEntryForm
     Private Sub txtEditor_KeyDown(sender As Object, e As KeyEventArgs) Handles cboEditor_Denku.KeyDown, txtEditorYmd.KeyDown, cboEditor_Koza.KeyDown, cboEditor_Bikou.KeyDown
         ' While the custom dropdown is open, keys stay with the list and are not passed to the
         ' grid handling.
-        If ControlDefs.GetCustomControlIsDroppedDown(sender) = False AndAlso e.Handled = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False AndAlso e.Handled = False Then
             FncItiranKeyDown(sender, e)
         End If
     End Sub
@@ -207,9 +207,9 @@ Partial Public Class DepositEntryForm
                         End With
                         ' A return value of 0 means a supplier was chosen. On any other result,
                         ' the cell keeps its current content.
-                        If AccountDataTypes.FK02_Search_Sirsk(val, True, AccountDataTypes.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 Then
+                        If FK02.FK02_Search_Sirsk(val, True, FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 Then
                             '選択された...
-                            m_MeisaiInput_Sirsk = AccountDataTypes.gusrFK02_Sirsk
+                            m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
 
                             With txtEditorStr_Nm
                                 .Text = m_MeisaiInput_Sirsk.SIRSK_RM
@@ -804,8 +804,8 @@ Partial Public Class DepositEntryForm
     '############################################################################
     Private Sub SetNrmCtlProperty()
         With txtTokskCd
-            .Format = AccountingHelper.gusrEditerCharSet_MstCd.Format
-            .ImeMode = AccountingHelper.gusrEditerCharSet_MstCd.ImeMode
+            .Format = FK01.gusrEditerCharSet_MstCd.Format
+            .ImeMode = FK01.gusrEditerCharSet_MstCd.ImeMode
             ' The customer code uses the shared master-code format and IME mode, limited to 14
             ' characters.
             .MaxLength = 14

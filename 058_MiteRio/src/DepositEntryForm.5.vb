@@ -312,7 +312,7 @@ Partial Public Class DepositEntryForm
 
             lst_Shortcuts.Clear()
 
-            ControlDefs.SetShortcuts(Me, GcShortcut1, lst_Shortcuts.ToArray, False)
+            CtlDef.SetShortcuts(Me, GcShortcut1, lst_Shortcuts.ToArray, False)
 
 
             ret = 0
@@ -344,7 +344,7 @@ Partial Public Class DepositEntryForm
             Dim strSQL As String
             Dim iRow As Integer
 
-            Dim iRet As CommonDefinitions.Com01Err
+            Dim iRet As Com01Def.Com01Err
 
             PO_ErrMsg = ""
 
@@ -359,17 +359,17 @@ Partial Public Class DepositEntryForm
             strSQL = strSQL & " A.DEN_BNR_CD = '6' AND"
             ' Single quotes are doubled so that the operator and company codes stay inside their
             ' SQL string literals.
-            strSQL = strSQL & " A.TAN_CD = '" & Replace(AccountingHelper.gstrInpMan, "'", "''") & "' AND"
+            strSQL = strSQL & " A.TAN_CD = '" & Replace(FK01.gstrInpMan, "'", "''") & "' AND"
             strSQL = strSQL & " A.SIYO_KBN = 1 AND"
-            strSQL = strSQL & " A.KAISYA_CD = '" & Replace(AccountingHelper.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " A.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             workDs = New DataSet
 
-            iRet = AccountingHelper.gcnnMain.ExecuteAdapter(strSQL, workDs, "")
+            iRet = FK01.gcnnMain.ExecuteAdapter(strSQL, workDs, "")
             If CInt(iRet) <> 0 Then
                 ' Only the Inv result triggers the second query, which reads the rows whose TAN_CD
                 ' is blank. Any other nonzero result fails straight away.
-                If iRet = CommonDefinitions.Com01Err.Inv Then
+                If iRet = Com01Def.Com01Err.Inv Then
 
                     '担者に登録がない場合は、担者'*'で再度検索を掛ける。
                     strSQL = ""
@@ -381,10 +381,10 @@ Partial Public Class DepositEntryForm
                     strSQL = strSQL & " A.DEN_BNR_CD = '6' AND"
                     strSQL = strSQL & " RTRIM(A.TAN_CD) = '' AND"
                     strSQL = strSQL & " A.SIYO_KBN = 1 AND"
-                    strSQL = strSQL & " A.KAISYA_CD = '" & Replace(AccountingHelper.gstrKaiCd, "'", "''") & "' "
+                    strSQL = strSQL & " A.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                     workDs = New DataSet
-                    iRet = AccountingHelper.gcnnMain.ExecuteAdapter(strSQL, workDs, "")
+                    iRet = FK01.gcnnMain.ExecuteAdapter(strSQL, workDs, "")
                     ' If the blank TAN_CD query also finds nothing, the result is success with
                     ' nothing skipped.
                     Select Case CInt(iRet)
@@ -392,7 +392,7 @@ Partial Public Class DepositEntryForm
                         Case 0
                             '成功なら何もしない
 
-                        Case CommonDefinitions.Com01Err.Inv
+                        Case Com01Def.Com01Err.Inv
                             '該当データ無し
                             ret = 0
                             Exit Try

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 ''' 得意先入金明細クラス
 ''' </summary>
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub SubChangeMode(PI_Mode As MyMode)
 
@@ -14,7 +14,7 @@ Partial Public Class DepositEntryForm
             Select Case PI_Mode
                 Case MyMode.InitErr
                     'メニューを使用不許可にする
-                    AccountingHelper.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", False)
+                    FK01.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", False)
 
                     '明細を非活性にする
                     With Me.BodyGroup
@@ -51,7 +51,7 @@ Partial Public Class DepositEntryForm
                     End If
 
                     'メニューを使用不許可にする
-                    AccountingHelper.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", False)
+                    FK01.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", False)
 
                     '明細を非活性にする
                     With Me.BodyGroup
@@ -74,7 +74,7 @@ Partial Public Class DepositEntryForm
                     ChangeEnabled_Panel(Me.DepositTypePanel, True)
 
                     ''伝票№初期フォーカス位置設定
-                    If m_Saiban.SAIBANHOU = FormDefs.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         Me.lblDenNo_Title.Text = "伝票No"
                         Me.txtDenNo.ReadOnly = False
                     Else
@@ -104,7 +104,7 @@ Partial Public Class DepositEntryForm
                     End If
 
                     'メニューを使用不許可にする
-                    AccountingHelper.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", False)
+                    FK01.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", False)
 
                     '明細を非活性にする
                     With Me.BodyGroup
@@ -148,7 +148,7 @@ Partial Public Class DepositEntryForm
 
                 Case MyMode.AddMulti, MyMode.EditMulti, MyMode.DeleteMulti
                     'メニューを使用可能にする
-                    AccountingHelper.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", True)
+                    FK01.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", True)
 
                     ''KEY活性にする
                     With Me.grpKey
@@ -161,7 +161,7 @@ Partial Public Class DepositEntryForm
                     ChangeEnabled_Panel(Me.DepositTypePanel, False)
                     ' In multi modes the key stays locked, except the slip number when adding with
                     ' manually entered numbering.
-                    If PI_Mode = MyMode.AddMulti And m_Saiban.SAIBANHOU = FormDefs.genmSaibanHou.Nyuryoku Then
+                    If PI_Mode = MyMode.AddMulti And m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         With Me.txtDenNo
                             .Enabled = True
                             .ReadOnly = False
@@ -186,7 +186,7 @@ Partial Public Class DepositEntryForm
 
                     ' The sales-slip header line is shown only for customers whose GAIKOKU_FL is
                     ' Soto. m_Toksk must be loaded before switching modes.
-                    If m_Toksk.GAIKOKU_FL = FormDefs.genmGaikokuFl.Soto Then
+                    If m_Toksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto Then
                         Me.pnlHdLine_UriDen.Visible = True
                     Else
                         Me.pnlHdLine_UriDen.Visible = False
@@ -221,7 +221,7 @@ Partial Public Class DepositEntryForm
 
                 Case MyMode.DoujiSousai
                     'メニューを使用可能にする
-                    AccountingHelper.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", True)
+                    FK01.FK01_SetMenuItemEnable(Me.titleMenu, "得意先債権情報を表示(&U)", True)
 
                     'KEY活性にする
                     With Me.grpKey
@@ -234,7 +234,7 @@ Partial Public Class DepositEntryForm
                     '入伝移区分,掛売消込区分パネル
                     ChangeEnabled_Panel(Me.DepositTypePanel, False)
                     ''伝票№初期フォーカス位置設定
-                    If m_Saiban.SAIBANHOU = FormDefs.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         Me.lblDenNo_Title.Text = "伝票No"
                         ' Enabled is set as well as ReadOnly, because the key panel was just
                         ' disabled above and ReadOnly alone does not undo that.
@@ -306,17 +306,17 @@ Partial Public Class DepositEntryForm
                 Case MyMode.AddSingle, MyMode.AddMulti, MyMode.DoujiSousai
                     With Me.lblMode
                         .Text = "新規伝票"
-                        .BackColor = AccountingHelper.gcolorModeNew
+                        .BackColor = FK01.gcolorModeNew
                     End With
                 Case MyMode.EditSingle, MyMode.EditMulti
                     With Me.lblMode
                         .Text = "伝票修正"
-                        .BackColor = AccountingHelper.gcolorModeEdt
+                        .BackColor = FK01.gcolorModeEdt
                     End With
                 Case MyMode.DeleteSingle, MyMode.DeleteMulti
                     With Me.lblMode
                         .Text = "伝票削除"
-                        .BackColor = AccountingHelper.gcolorModeDel
+                        .BackColor = FK01.gcolorModeDel
                     End With
                 Case Else
                     With Me.lblMode
@@ -424,7 +424,7 @@ Partial Public Class DepositEntryForm
                 ' A locked panel gets the shared locked colour, and an unlocked one goes back to
                 ' transparent.
                 .Enabled = False
-                .BackColor = ControlDefs.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
 
@@ -500,12 +500,12 @@ Partial Public Class DepositEntryForm
     ''' （優先事由：売上委託区分）
     ''' </summary>
     ''' <param name="PI_NyuDenSyuFl">入伝移区分</param>
-    Private Sub Set_radNyuDenSyuFl(ByVal PI_NyuDenSyuFl As FormDefs.genmNyuShaDenSyuFl)
+    Private Sub Set_radNyuDenSyuFl(ByVal PI_NyuDenSyuFl As FKDef.genmNyuShaDenSyuFl)
 
         Select Case PI_NyuDenSyuFl
-            Case FormDefs.genmNyuShaDenSyuFl.Maeuke
+            Case FKDef.genmNyuShaDenSyuFl.Maeuke
                 Me.DepositTypeReceipt.Checked = True
-            Case FormDefs.genmNyuShaDenSyuFl.MaeFuri
+            Case FKDef.genmNyuShaDenSyuFl.MaeFuri
                 Me.radNyuDenSyuFl_MaeFuri.Checked = True
             ' Any value other than Maeuke or MaeFuri falls back to Normal, so one choice is always
             ' checked.
@@ -518,11 +518,11 @@ Partial Public Class DepositEntryForm
     ''' 入金移伝区分ラジオにマスタの区分値セット
     ''' </summary>
     ''' <param name="PI_MstGenkakeFl">『得意先マスタ』現金掛け区分</param>
-    Private Sub Set_radNyuDenSyuFl(ByVal PI_MstGenkakeFl As FormDefs.genmGenKakeFl)
+    Private Sub Set_radNyuDenSyuFl(ByVal PI_MstGenkakeFl As FKDef.genmGenKakeFl)
 
         ' Built from the master, only Mae maps to receipt. MaeFuri is never chosen here.
         Select Case PI_MstGenkakeFl
-            Case FormDefs.genmGenKakeFl.Mae
+            Case FKDef.genmGenKakeFl.Mae
                 Me.DepositTypeReceipt.Checked = True
             Case Else
                 Me.radNyuDenSyuFl_Normal.Checked = True

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '--------------------------------------------------------------
     '伝区
@@ -150,7 +150,7 @@ Partial Public Class DepositEntryForm
             sTemp = SpdComm.GetCellValue_String(Me.spd1_Main, nDanIdx + stSpdCell.Dan, stSpdCell.Retu)
 
             '伝区Idx取得
-            wkDenkuIdx = DenkuModule.FK07_GetDenkuIdx(m_Denku, sTemp)
+            wkDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, sTemp)
 
             Select Case TypeName(m_curEditor)
                 Case "Ctl_GcColorText"
@@ -202,7 +202,7 @@ Partial Public Class DepositEntryForm
                         Case 2  '口座
                             stSpdCell = m_SpdInfo.Fld(13)
                             wkKozaCd = SpdComm.GetCellValue_String(Me.spd1_Main, nDanIdx + stSpdCell.Dan, stSpdCell.Retu)
-                            wkKozaIdx = DenkuModule.FK07_GetKozaIdx(_bankAccounts, wkKozaCd)
+                            wkKozaIdx = FK07.FK07_GetKozaIdx(_bankAccounts, wkKozaCd)
                             ' An account code that is not in _bankAccounts selects the first
                             ' entry, index 0.
                             If wkKozaIdx < 0 Then 'ない時
@@ -388,7 +388,7 @@ Partial Public Class DepositEntryForm
             stSpdCell = m_SpdInfo.Fld(12)
             sTemp = SpdComm.GetCellValue_String(Me.spd1_Main, nDanIdx + stSpdCell.Dan, stSpdCell.Retu)
             '伝区Idx取得
-            wkDenkuIdx = DenkuModule.FK07_GetDenkuIdx(m_Denku, sTemp)
+            wkDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, sTemp)
 
             '値セット
             Select Case nFldIdx
@@ -430,7 +430,7 @@ Partial Public Class DepositEntryForm
                     If bRet AndAlso sText.Trim <> "" Then
                         Dim dtTekiyoDt As Date
                         Dim sSiharaiDt As String
-                        dtTekiyoDt = DateUtil.Com06_ToDate(sText, DateUtil.DATESTR_TYPE.YMD)
+                        dtTekiyoDt = Com06.Com06_ToDate(sText, Com06.DATESTR_TYPE.YMD)
                         ' The due date is TEGATA_SITE calendar days after the bill date. With a
                         ' site of 90, it lands 90 days later. Invariant formatting keeps the
                         ' yyyyMMdd digits Gregorian whatever the thread culture.
@@ -469,7 +469,7 @@ Partial Public Class DepositEntryForm
                 Case 8
                     ' The text is cut to 20 again before being stored, in line with MaxLength 20
                     ' in SetEditor.
-                    sText = DateUtil.Com06_StrCut(sText, 20, "L", False).Trim
+                    sText = Com06.Com06_StrCut(sText, 20, "L", False).Trim
                     stSpdCell = m_SpdInfo.Fld(8)
                     SpdComm.SetCellValue_String(Me.spd1_Main, nDanIdx + stSpdCell.Dan, stSpdCell.Retu, sText, bRet)
 
@@ -536,7 +536,7 @@ Partial Public Class DepositEntryForm
             Select Case keyData
 
                 Case Keys.Tab
-                    FocusHelper.SetFocusToNextControl(Me, DetailSheet, True, True, True)
+                    Com09.SetFocusToNextControl(Me, DetailSheet, True, True, True)
                     Return True
 
                 Case Else

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言(この画面のみで使用)"
 
@@ -40,7 +40,7 @@ Partial Public Class DepositEntryForm
 
             ' While a custom control's dropdown is open, the key is left to the dropdown so arrows
             ' and Enter pick an item instead of moving the cell.
-            If ControlDefs.GetCustomControlIsDroppedDown(sender) Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then
                 Exit Try
             End If
 
@@ -382,7 +382,7 @@ Partial Public Class DepositEntryForm
         Try
             ' A nonzero result leaves the screen in its current mode. The Finally block still
             ' shows the form and any message.
-            If AccountingHelper.FK01_GetSaiban(False, "6", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU _
+            If FK01.FK01_GetSaiban(False, "6", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU _
                                                    , m_Saiban.DATA_NO, m_Saiban.DEN_NO, wErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
                 Exit Sub
             End If
@@ -390,7 +390,7 @@ Partial Public Class DepositEntryForm
             ' With the Nyuryoku numbering method the user types the slip number, so the field
             ' stays empty and gets focus. Otherwise the issued number is filled in and focus skips
             ' to the customer code.
-            If m_Saiban.SAIBANHOU = FormDefs.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 wDenNo = ""
                 wObj = txtDenNo
             Else
@@ -438,7 +438,7 @@ Partial Public Class DepositEntryForm
                 If wObj IsNot Nothing AndAlso wObj.Enabled = True Then
                     wObj.Focus()
                 Else
-                    Call FocusHelper.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
 
                 wObj = Nothing
@@ -504,7 +504,7 @@ Partial Public Class DepositEntryForm
                 If wObj IsNot Nothing AndAlso wObj.Enabled = True Then
                     wObj.Focus()
                 Else
-                    Call FocusHelper.SetFocusToNextControl(Me, pnlKey, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
 
                 wObj = Nothing
@@ -546,7 +546,7 @@ Partial Public Class DepositEntryForm
 
             ' For the MaeFuri deposit type, inserting, deleting and moving rows are turned off on
             ' top of the permissions already in m_GamenKyoka.
-            If m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.MaeFuri Then
+            If m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
                 With m_GamenKyoka
                     .RowAdd = False                                        '行挿入
                     .RowDel = False                                        '行削除
@@ -561,7 +561,7 @@ Partial Public Class DepositEntryForm
                 .DEN_YMD = m_KjnDate.DefaultDenYmd
 
                 '請求締日は締日算出処理にて設定する
-                wErr = AccountingHelper.FK01_CalcSimeYmd(.DEN_YMD _
+                wErr = FK01.FK01_CalcSimeYmd(.DEN_YMD _
                                               , m_Toksk.SIME_TYPE _
                                               , m_SimeYmdChkArgs.SIME_YMD _
                                               , m_SimeYmdChkArgs.KET_MD _
@@ -572,8 +572,8 @@ Partial Public Class DepositEntryForm
 
                 ' The login user becomes the staff member when the setting is Login. Otherwise the
                 ' customer's sales rep code is used with spaces trimmed.
-                If AccountingHelper.gunyINP_TAN_KBN = FormDefs.genmInpTanKbn.Login Then
-                    .TAN_CD = AccountingHelper.gstrInpMan
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Login Then
+                    .TAN_CD = FK01.gstrInpMan
                 Else
                     .TAN_CD = Trim(m_Toksk.EIG_TNT_CD)
                 End If
@@ -586,7 +586,7 @@ Partial Public Class DepositEntryForm
                     .RATE = 1
                 Else
                     'レート情報
-                    .RATE = ExchangeRateModule.FK25_GetRate(.TUKA_CD, .DEN_YMD)
+                    .RATE = MDL_FK25.FK25_GetRate(.TUKA_CD, .DEN_YMD)
                 End If
             End With
 
@@ -605,7 +605,7 @@ Partial Public Class DepositEntryForm
 
             'Bd退避エリアにデフォルトの行を作成
             Select Case m_Target.NYUDEN_SYU_FL
-                Case FormDefs.genmNyuShaDenSyuFl.MaeFuri
+                Case FKDef.genmNyuShaDenSyuFl.MaeFuri
                     wErr = SetBdLstForAddMode_MaeFuri(m_NykNew.Bd, wErrMsg)
                 Case Else
                     wErr = SetBdLstForAddMode(m_NykNew.Bd, wErrMsg)
@@ -647,7 +647,7 @@ Partial Public Class DepositEntryForm
                 If wObj IsNot Nothing AndAlso wObj.Enabled = True Then
                     wObj.Focus()
                 Else
-                    Call FocusHelper.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
                 End If
 
                 wObj = Nothing
@@ -697,7 +697,7 @@ Partial Public Class DepositEntryForm
 
             ' This repeats the MaeFuri row limits from add mode, so an existing MaeFuri slip
             ' cannot gain rows either.
-            If m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.MaeFuri Then
+            If m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
                 With m_GamenKyoka
                     .RowAdd = False                                        '行挿入
                     .RowDel = False                                        '行削除
@@ -746,7 +746,7 @@ Partial Public Class DepositEntryForm
                 If wObj IsNot Nothing AndAlso wObj.Enabled = True Then
                     wObj.Focus()
                 Else
-                    Call FocusHelper.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
+                    Call Com09.SetFocusToNextControl(Me, HeaderPanel, True, True, True)
                 End If
 
                 wObj = Nothing

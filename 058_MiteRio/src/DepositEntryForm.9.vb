@@ -1,5 +1,5 @@
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '-----------------------------------------------------------------------------
 
@@ -48,7 +48,7 @@ Partial Public Class DepositEntryForm
             '　新伝票番号を取得する場合に備え
             '　採番マスタの最終更新を読み込んでおく
             '-----------------------------------------------------------------------
-            iRtn = AccountingHelper.FK01_GetSaiban(False, "6", m_NykOld.DEN_YMD, _
+            iRtn = FK01.FK01_GetSaiban(False, "6", m_NykOld.DEN_YMD, _
                                        m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, _
                                        sErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
             ' Exit Sub inside Try still runs Finally, which re-enables the form, switches to
@@ -60,7 +60,7 @@ Partial Public Class DepositEntryForm
 
             ' Outside Nyuryoku numbering, the number read from the numbering master is shown in
             ' advance. Under Nyuryoku the box stays empty for the user to type.
-            If Me.m_Saiban.SAIBANHOU <> FormDefs.genmSaibanHou.Nyuryoku Then
+            If Me.m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                 NewDennNoStr = CType(Me.m_Saiban.DEN_NO, String)
             End If
 
@@ -121,8 +121,8 @@ Partial Public Class DepositEntryForm
                 .FURI_OYA_DATA_NO = 0
                 .CHECK_FL = 0
                 .DENH_FL = 0
-                .TENSO_FL = FormDefs.genmTensoFl.Mi
-                .SEIQ_FL = FormDefs.genmSeiqFl.Mi
+                .TENSO_FL = FKDef.genmTensoFl.Mi
+                .SEIQ_FL = FKDef.genmSeiqFl.Mi
                 .TRK_YMD = ""
                 .MNT_YMD = ""
                 .CHG_YMD = ""
@@ -180,7 +180,7 @@ Partial Public Class DepositEntryForm
             End If
 
             '前受金伝票ではテーブル「NYKT01_DTL」に伝票明細情報が登録されないため「行追加」を不能にする
-            If Me.m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.MaeFuri Then
+            If Me.m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
                 With m_GamenKyoka
                     .RowAdd = False '行追加の許可
                     .RowDel = False '行削除の許可
@@ -266,7 +266,7 @@ Partial Public Class DepositEntryForm
                     FocusCtrl.Enabled = True Then
                     FocusCtrl.Focus()
                 Else
-                    FocusHelper.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
                 End If
 
                 FocusCtrl = Nothing
@@ -375,7 +375,7 @@ Partial Public Class DepositEntryForm
             End If
 
             '前受金伝票ではテーブル「NYKT01_DTL」に伝票明細情報が登録されないため「行追加」を不能にする
-            If Me.m_Target.NYUDEN_SYU_FL = FormDefs.genmNyuShaDenSyuFl.MaeFuri Then
+            If Me.m_Target.NYUDEN_SYU_FL = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
                 With m_GamenKyoka
                     .RowAdd = False '行追加の許可
                     .RowDel = False '行削除の許可
@@ -439,7 +439,7 @@ Partial Public Class DepositEntryForm
                     FocusCtrl.Enabled = True Then
                     FocusCtrl.Focus()
                 Else
-                    FocusHelper.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
                 End If
 
                 FocusCtrl = Nothing
@@ -534,7 +534,7 @@ Partial Public Class DepositEntryForm
                 '　規定値設定　締め月日、通貨情報、レート
                 '-----------------------------------------------------------------------
                 '
-                iRtn = AccountingHelper.FK01_CalcSimeYmd(.DEN_YMD, m_Toksk.SIME_TYPE, Me.m_SimeYmdChkArgs.SIME_YMD, Me.m_SimeYmdChkArgs.KET_MD, sMsg)
+                iRtn = FK01.FK01_CalcSimeYmd(.DEN_YMD, m_Toksk.SIME_TYPE, Me.m_SimeYmdChkArgs.SIME_YMD, Me.m_SimeYmdChkArgs.KET_MD, sMsg)
 
                 ' The computed closing date comes back through sMsg.
                 .SIME_YMD = sMsg
@@ -544,7 +544,7 @@ Partial Public Class DepositEntryForm
                 If .TUKA_CD = "JPY" Then
                     .RATE = 1
                 Else
-                    .RATE = ExchangeRateModule.FK25_GetRate(.TUKA_CD, .DEN_YMD)
+                    .RATE = MDL_FK25.FK25_GetRate(.TUKA_CD, .DEN_YMD)
                 End If
                 '-----------------------------------------------------------------------
                 '　ヘッダを読み込み、変数等読込み（構造体へのセットを含む）
@@ -661,16 +661,16 @@ Partial Public Class DepositEntryForm
             txtDenYmd.Text = PI_HdNew.DEN_YMD
             txtDenYmd.Modified = False
 
-            txtSimeYmd.Text = DateUtil.Com06_99toDD(PI_HdNew.SIME_YMD)
+            txtSimeYmd.Text = Com06.Com06_99toDD(PI_HdNew.SIME_YMD)
             txtSimeYmd.Modified = False
 
             ' A negative search result returns -255 with PO_ErrMsg still empty.
-            If AccountDataTypes.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, AccountDataTypes.SirskUseKind.SiyoAll, "", "") < 0 Then
+            If FK02.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, FK02.SirskUseKind.SiyoAll, "", "") < 0 Then
                 Return iRtn
             End If
             ' The search result comes back through the shared gusrFK02_Tanto, so it is copied
             ' right after the call.
-            m_Tanto = AccountDataTypes.gusrFK02_Tanto
+            m_Tanto = FK02.gusrFK02_Tanto
 
 
             '担当者コード
@@ -685,7 +685,7 @@ Partial Public Class DepositEntryForm
             lblTegataSite.Text = CType(m_Toksk.TEGATA_SITE, String) + "日"
 
             With Me.lblTesuuryoFl
-                If m_Toksk.TESUURYO_FL = FormDefs.genmTesuuryoFl.Senpou Then
+                If m_Toksk.TESUURYO_FL = FKDef.genmTesuuryoFl.Senpou Then
                     .Text = "先方負担"
                 Else
                     .Text = "当方負担"
@@ -727,7 +727,7 @@ Partial Public Class DepositEntryForm
                 Dim inx As Integer
                 ' Both number formats below take KIN_KETA from this currency's CurrencyList entry.
                 ' A change of currency needs this block to run again.
-                inx = ExchangeRateModule.FK25_GetTukaIdx(CurrencyList, CurrencyLabel.Text)
+                inx = MDL_FK25.FK25_GetTukaIdx(CurrencyList, CurrencyLabel.Text)
 
                 .SetInputFields(11, CurrencyList(inx).KIN_KETA, "")
                 .SetDisplayFields(CurrencyList(inx).KIN_KETA, ",")
@@ -784,7 +784,7 @@ Partial Public Class DepositEntryForm
 
                     ' Under Nyuryoku numbering, focus goes to the slip number. Otherwise it goes
                     ' straight to the customer code.
-                    If Me.m_Saiban.SAIBANHOU = FormDefs.genmSaibanHou.Nyuryoku Then
+                    If Me.m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         FocusCtrl = txtDenNo
                     Else
                         FocusCtrl = txtTokskCd
@@ -829,7 +829,7 @@ Partial Public Class DepositEntryForm
                    FocusCtrl.Enabled = True Then
                     FocusCtrl.Focus()
                 Else
-                    FocusHelper.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, Me.HeaderPanel, True, True, True)
                 End If
 
                 FocusCtrl = Nothing
@@ -866,7 +866,7 @@ Partial Public Class DepositEntryForm
             PO_ErrMsg = ""
 
             Select Case Me.m_Target.NYUDEN_SYU_FL
-                Case FormDefs.genmNyuShaDenSyuFl.Maeuke
+                Case FKDef.genmNyuShaDenSyuFl.Maeuke
                     DenKuKbdList.Add("680")
                     DenKuKbdList.Add("681")
                     DenKuKbdList.Add("682")
@@ -874,7 +874,7 @@ Partial Public Class DepositEntryForm
                     DenKuKbdList.Add("684")
                     DenKuKbdList.Add("687")
 
-                Case FormDefs.genmNyuShaDenSyuFl.MaeFuri
+                Case FKDef.genmNyuShaDenSyuFl.MaeFuri
                     DenKuKbdList.Add("689")
 
                 Case Else
@@ -907,7 +907,7 @@ Partial Public Class DepositEntryForm
 
 
             '伝区コンボボックスに表示する対象伝区のリストを取得する
-            Dim iSetRtn As Integer = DenkuModule.FK07_SetDenkuLst("6", Me.m_Denku, Me.cboEditor_Denku, _
+            Dim iSetRtn As Integer = FK07.FK07_SetDenkuLst("6", Me.m_Denku, Me.cboEditor_Denku, _
                                          PO_ErrMsg, _
                                          1, sSQL, False)
 
@@ -921,20 +921,20 @@ Partial Public Class DepositEntryForm
             ' 伝区マスタから取得。取得出来ない場合はエラー。
             '-----------------------------------------------------------------------
             Select Case Me.m_Target.NYUDEN_SYU_FL
-                Case FormDefs.genmNyuShaDenSyuFl.Maeuke
+                Case FKDef.genmNyuShaDenSyuFl.Maeuke
                     ' Index into m_Denku, which FK07_SetDenkuLst filled above. A negative value
                     ' means the code was not in the loaded list and is reported as missing master
                     ' data.
                     Me.m_nInitDenkuIdx = _
-                        DenkuModule.FK07_GetDenkuIdx(m_Denku, "680")
+                        FK07.FK07_GetDenkuIdx(m_Denku, "680")
 
-                Case FormDefs.genmNyuShaDenSyuFl.MaeFuri
+                Case FKDef.genmNyuShaDenSyuFl.MaeFuri
                     Me.m_nInitDenkuIdx = _
-                        DenkuModule.FK07_GetDenkuIdx(m_Denku, "689")
+                        FK07.FK07_GetDenkuIdx(m_Denku, "689")
 
                 Case Else
                     Me.m_nInitDenkuIdx = _
-                        DenkuModule.FK07_GetDenkuIdx(m_Denku, "610")
+                        FK07.FK07_GetDenkuIdx(m_Denku, "610")
             End Select
 
             If Me.m_nInitDenkuIdx < 0 Then
@@ -949,10 +949,10 @@ Partial Public Class DepositEntryForm
             Select Case Me.m_Target.NYUDEN_SYU_FL
                 ' Ordinary deposits also require 610 in the loaded list. Maeuke and MaeFuri skip
                 ' this check.
-                Case FormDefs.genmNyuShaDenSyuFl.Maeuke, FormDefs.genmNyuShaDenSyuFl.MaeFuri
+                Case FKDef.genmNyuShaDenSyuFl.Maeuke, FKDef.genmNyuShaDenSyuFl.MaeFuri
                     'nop
                 Case Else
-                    If DenkuModule.FK07_GetDenkuIdx(m_Denku, "610") < 0 Then
+                    If FK07.FK07_GetDenkuIdx(m_Denku, "610") < 0 Then
                         PO_ErrMsg = "システムエラーです。" + vbCrLf + "（伝区マスタのデータが不足しています。）"
                         Return iRtn
                     End If
@@ -1050,14 +1050,14 @@ Partial Public Class DepositEntryForm
 
     End Sub
 
-    Private Sub SetHdDateDisplayFormat(PI_SimeType As FormDefs.genmSimeType)
+    Private Sub SetHdDateDisplayFormat(PI_SimeType As FKDef.genmSimeType)
 
         ' The formats are cleared first so that repeated calls do not add more formats.
         Me.txtDenYmd.DisplayFields.Clear()
         Me.txtSimeYmd.DisplayFields.Clear()
 
         '週締めの場合は曜日も表示
-        If PI_SimeType = FormDefs.genmSimeType.Syu Then
+        If PI_SimeType = FKDef.genmSimeType.Syu Then
             Me.txtDenYmd.DisplayFields.AddRange("yyyy/MM/dd(ddd)")
             Me.txtSimeYmd.DisplayFields.AddRange("yyyy/MM/dd(ddd)")
         Else

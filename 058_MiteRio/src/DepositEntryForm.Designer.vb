@@ -1,5 +1,5 @@
 Partial Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''デザイナー サポートに必要なメソッドです。

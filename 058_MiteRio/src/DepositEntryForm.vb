@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class DepositEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -114,7 +114,7 @@ Partial Public Class DepositEntryForm
     Private m_SimeYmdChkArgs As gtypSimeYmdChkArgs
 
     '課税項目
-    Private _taxCategories() As TaxRateModule.TaxCategoryRecord
+    Private _taxCategories() As MDL_FK14.TaxCategoryRecord
 
     '採番
     Private m_Saiban As typSaiban

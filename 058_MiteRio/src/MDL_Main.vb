@@ -21,7 +21,7 @@ Module MDL_Main
     ''' <summary>
     ''' 通貨リスト
     ''' </summary>
-    Public CurrencyList As List(Of ExchangeRateModule.CurrencyRecord) = New List(Of ExchangeRateModule.CurrencyRecord)
+    Public CurrencyList As List(Of MDL_FK25.CurrencyRecord) = New List(Of MDL_FK25.CurrencyRecord)
     Public g_nTukaIdx_Jpy As Integer = -1
 
     Public Structure typUriDen
@@ -201,14 +201,14 @@ Module MDL_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             '共通モジュール 変数初期化
-            AccountingHelper.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
             ' A nonzero result stops startup. Finally still shows strErr if the call filled it,
             ' and still releases the mutex.
-            If AccountingHelper.FK01_Initialize(True, strErr) <> 0 Then
+            If FK01.FK01_Initialize(True, strErr) <> 0 Then
                 Exit Sub
             End If
 
-            AccountingHelper.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Dim objForm As DepositEntryForm = New DepositEntryForm
 
@@ -220,7 +220,7 @@ Module MDL_Main
             End If
 
             '共通モジュール 変数開放
-            AccountingHelper.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As System.Exception
             Dim objTrace As StackTrace = New StackTrace

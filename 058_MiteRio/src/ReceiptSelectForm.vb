@@ -115,7 +115,7 @@ Public Class ReceiptSelectForm
             RestoreColWidth()
 
             'ウィンドウ状態復元
-            If Com05.Com05_IniGet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name,
                             "WindowState", L_sINI) = 0 AndAlso
                IsNumeric(L_sINI) Then
 
@@ -127,36 +127,36 @@ Public Class ReceiptSelectForm
                         Me.WindowState = FormWindowState.Maximized
 
                     Case System.Windows.Forms.FormWindowState.Minimized
-                        FocusHelper.COM09_LocateForm(Me, FocusHelper.Com09_PosH.Right, FocusHelper.Com09_PosV.Top)
+                        Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
 
                     Case Else
                         'フォーム左端位置復元
-                        If Com05.Com05_IniGet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name,
                                         "GamenLeft", L_sINI) = 0 AndAlso
                            IsNumeric(L_sINI) Then
                             Me.Left = CInt(L_sINI)
                         End If
                         'フォーム上端位置復元
-                        If Com05.Com05_IniGet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name,
                                         "GamenTop", L_sINI) = 0 AndAlso
                            IsNumeric(L_sINI) Then
                             Me.Top = CInt(L_sINI)
                         End If
                         'フォーム幅（サイズ）復元
-                        If Com05.Com05_IniGet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name,
                                         "GamenWidth", L_sINI) = 0 AndAlso
                            IsNumeric(L_sINI) Then
                             Me.Width = CInt(L_sINI)
                         End If
                         'フォーム高さ（サイズ）復元
-                        If Com05.Com05_IniGet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name,
                                         "GamenHeight", L_sINI) = 0 AndAlso
                            IsNumeric(L_sINI) Then
                             Me.Height = CInt(L_sINI)
                         End If
                 End Select
             Else
-                FocusHelper.COM09_LocateForm(Me, FocusHelper.Com09_PosH.Right, FocusHelper.Com09_PosV.Top)
+                Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
             End If
 
             With (g_UriDenSelect)
@@ -170,7 +170,7 @@ Public Class ReceiptSelectForm
                 txtDenYmd_To.Text = .UriYmd_To
                 txtTanCd.Text = .UriTanCd
                 txtTanCd.CdCheck()
-                CurrencyCombo.SelectedIndex = ExchangeRateModule.FK25_GetTukaIdx(CurrencyList, .TUKA_CD)
+                CurrencyCombo.SelectedIndex = MDL_FK25.FK25_GetTukaIdx(CurrencyList, .TUKA_CD)
             End With
 
             ' The form is shown before the search so it is visible while the worker runs.
@@ -298,19 +298,19 @@ Public Class ReceiptSelectForm
             SaveColWidth()
 
             'ウィンドウ状態保存
-            Com05.Com05_IniSet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
                          "WindowState", CStr(Me.WindowState))
             'フォーム左端位置保存
-            Com05.Com05_IniSet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
                          "GamenLeft", CStr(Me.Left))
             'フォーム上端位置保存
-            Com05.Com05_IniSet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
                          "GamenTop", CStr(Me.Top))
             'フォーム幅（サイズ）保存
-            Com05.Com05_IniSet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
                          "GamenWidth", CStr(Me.Width))
             'フォーム高さ（サイズ）保存
-            Com05.Com05_IniSet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
                          "GamenHeight", CStr(Me.Height))
         Catch ex As Exception
 
@@ -355,7 +355,7 @@ Public Class ReceiptSelectForm
         '使用する全てのコンボボックスに設定するイベントハンドラ
         Dim L_nKey As Windows.Forms.Keys
 
-        If ControlDefs.GetCustomControlIsDroppedDown(sender) Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Exit Sub
         End If
 
@@ -500,7 +500,7 @@ Public Class ReceiptSelectForm
             PO_ErrMsg = ""
 
             ary.Clear()
-            ControlDefs.SetShortcuts(Me, GcShortcut1, ary.ToArray, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, ary.ToArray, True)
 
             SetShortcutsAll = 0
         Catch ex As Exception
@@ -585,7 +585,7 @@ Public Class ReceiptSelectForm
                 With (spd1_Main.Columns(i))
                     If .Visible Then
                         '列幅復元
-                        If Com05.Com05_IniGet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name,
                                         "ColWidth_" & CType(i, colIdx).ToString, L_sINI) = 0 AndAlso
                            IsNumeric(L_sINI) Then
                             ' Stored widths under C_DISPCOL_WIDTH_MIN are ignored, and the
@@ -618,7 +618,7 @@ Public Class ReceiptSelectForm
         ' visible columns.
         For i As Integer = 0 To colIdx.ColCnt - 1
             '列幅保存
-            Com05.Com05_IniSet(AccountingHelper.gstrMyPgIniFullPath, Me.Name,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name,
                          "ColWidth_" & CType(i, colIdx).ToString,
                          CStr(spd1_Main.Columns(i).Width))
         Next
@@ -791,7 +791,7 @@ Public Class ReceiptSelectForm
 
             L_Sb.AppendLine(" D11.TUKA_CD = '" & CurrencyList(CurrencyCombo.SelectedIndex).TUKA_CD & "' AND ")
 
-            L_Sb.AppendLine(" D11.KAISYA_CD = '" & AccountingHelper.gstrKaiCd & "' ")
+            L_Sb.AppendLine(" D11.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             L_strWhere = L_Sb.ToString
 
@@ -1017,16 +1017,16 @@ Public Class ReceiptSelectForm
         Try
             ' The result stays at Err unless the adapter returns Ok or Inv. m_sBgErrMsg is written
             ' here and read only after completion.
-            e.Result = CommonDefinitions.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Err
             m_sBgErrMsg = ""
 
-            Select Case AccountingHelper.gcnnMain.ExecuteAdapter(m_sSql,
+            Select Case FK01.gcnnMain.ExecuteAdapter(m_sSql,
                                                 m_ds, "")
-                Case CommonDefinitions.Com01Err.Ok
-                    e.Result = CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
+                    e.Result = Com01Def.Com01Err.Ok
 
-                Case CommonDefinitions.Com01Err.Inv
-                    e.Result = CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
+                    e.Result = Com01Def.Com01Err.Inv
 
                 Case Else
                     m_sBgErrMsg = "データの読み込みに失敗しました。"

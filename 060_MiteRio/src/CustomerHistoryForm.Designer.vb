@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class CustomerHistoryForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     '開発者は、フォーム デザイナーでのフォームの編集に 'Dispose' プログラムを上書きします。 
     <System.Diagnostics.DebuggerNonUserCode()> _

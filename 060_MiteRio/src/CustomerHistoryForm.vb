@@ -144,17 +144,17 @@ Public Class CustomerHistoryForm
             '------------------------------------------------------------------------
             ' ＰＧ排他制御スタート
             '------------------------------------------------------------------------
-            If AppSession.FK01_UpdateActivePG(AppSession.gstrPgID, Me.Handle, G_SQLstr) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, G_SQLstr) < 0 Then Exit Sub
 
             '------------------------------------------------------------------------------------
             '   サンショウ  SHIFT+F1でサンショウ処理を起動できます。
             '------------------------------------------------------------------------------------
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, New String() {"txtCd"}, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtCd"}, True)
 
             '------------------------------------------------------------------------------------
             '   前回終了時の状態を復元します
             '------------------------------------------------------------------------------------
-            If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
 
                 ' The INI holds WindowState as its numeric string, written by CType in
                 ' FormClosing. The string is converted to a number for this comparison.
@@ -163,29 +163,29 @@ Public Class CustomerHistoryForm
 
                 ElseIf strWINDOWSTATE <> FormWindowState.Minimized Then '最小化以外(通常)の場合
                     ' サイズ・位置を復元します
-                    If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
                         ' CInt throws on a non-numeric INI value. The Catch then skips the
                         ' remaining restore steps and the SubChangeMode(Init) call.
                         Me.Width = CInt(strWINDOWSTATE)
                     End If
-                    If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
                         Me.Height = CInt(strWINDOWSTATE)
                     End If
-                    If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
                         Me.Top = CInt(strWINDOWSTATE)
                     End If
-                    If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
                         Me.Left = CInt(strWINDOWSTATE)
                     End If
                 End If
                 '列の幅の復元
-                If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+                If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
                     spd1_Sheet1.Columns(enmCol.MainVal).Width = CInt(strWINDOWSTATE)
                 End If
-                If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+                If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
                     spd1_Sheet1.Columns(enmCol.AftVal).Width = CInt(strWINDOWSTATE)
                 End If
-                If (IniFileAccess.Com05_IniGet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
+                If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", strWINDOWSTATE) = 0) And (strWINDOWSTATE <> "") Then
                     spd1_Sheet1.Columns(enmCol.Setumei).Width = CInt(strWINDOWSTATE)
                 End If
 
@@ -218,21 +218,21 @@ Public Class CustomerHistoryForm
     Private Sub CustomerHistoryForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         '終了したことを通知
-        Call AppSession.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         '新座標を保持
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
         ' Size and position are saved even when the window is maximized. On restore they are read
         ' only when the saved state was normal.
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         '列の幅の保存
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(enmCol.MainVal).Width))
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(enmCol.AftVal).Width))
-        IniFileAccess.Com05_IniSet(AppSession.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(enmCol.Setumei).Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthMain", CStr(spd1_Sheet1.Columns(enmCol.MainVal).Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSub", CStr(spd1_Sheet1.Columns(enmCol.AftVal).Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidthSetumei", CStr(spd1_Sheet1.Columns(enmCol.Setumei).Width))
     End Sub
 
 
@@ -248,7 +248,7 @@ Public Class CustomerHistoryForm
         '   ドロップダウン表示中でなく、フォームが使用可能状態時のみ処理を行う
         '------------------------------------------------------------------------------------
 
-        If (ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = False) And (Me.Enabled = True) Then
+        If (CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False) And (Me.Enabled = True) Then
 
             '------------------------------------------------------------------------------------
             '   押されたキーで処理を分岐します
@@ -331,7 +331,7 @@ Public Class CustomerHistoryForm
 
             spd1_Sheet1.Columns(enmCol.FieldKm).Visible = False
 
-            spd1_Sheet1.Columns(enmCol.Setumei).BackColor = ControlDefaults.lockedBackColor
+            spd1_Sheet1.Columns(enmCol.Setumei).BackColor = CtlDef.lockedBackColor
 
             SetSpdDefine = 0
 
@@ -614,7 +614,7 @@ Public Class CustomerHistoryForm
         Dim G_SQLstr As String = ""
 
         Try
-            AppSession.FK01_WriteOpeLog("表示", "得意先コード: " & txtCd.Text)
+            FK01.FK01_WriteOpeLog("表示", "得意先コード: " & txtCd.Text)
 
             'データ取得
             If HistoryDataAccess.GetData(txtCd.Text, m_ds, G_SQLstr) < 0 Then Exit Sub

@@ -323,7 +323,7 @@ Partial Public Class FRM_D81_001
                     '******************
                     If m_Mode = MyMode.Add_2 Then
                         If m_ShaNew.Bd(ptn).DENKU_CD = "318" Then
-                            If gunyKAIKEI_SOFT <> MDL_FK00.genmKaiKeiSoft.NEC_AIDEE Then
+                            If gunyKAIKEI_SOFT <> FKDef.genmKaiKeiSoft.NEC_AIDEE Then
                                 If m_DenkuSha(DenkuIdx).SIWAKE_FL = 0 Then
                                     If m_ShaNew.Bd(ptn).TOKSK_CD.Trim() = "" Then
 

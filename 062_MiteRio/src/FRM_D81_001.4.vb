@@ -349,7 +349,7 @@ Partial Public Class FRM_D81_001
 
             DS_C11 = New DataSet
             Com01Err = gcnnMain.ExecuteAdapter(SQL, DS_C11, "")
-            If Com01Err <> Com01Def.Com01Err.Suc Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 ' Only an Inv result from the user's own query falls back to the company rows with
                 ' a blank TAN_CD. When the user has rows, they replace the company rows rather
                 ' than merge with them.
@@ -367,7 +367,7 @@ Partial Public Class FRM_D81_001
 
                     DS_C11 = New DataSet
                     Com01Err = gcnnMain.ExecuteAdapter(SQL, DS_C11, "")
-                    If Com01Err = Com01Def.Com01Err.Suc Then
+                    If Com01Err = Com01Def.Com01Err.Ok Then
                     ElseIf Com01Err = Com01Def.Com01Err.Inv Then
                         ' Inv from the company query too means nothing is skipped. This still
                         ' returns 0, the normal end code per the header.

@@ -15,7 +15,7 @@ Partial Module JournalWorkModule
 
 
     Private Function ReadWkData_Uri_3_ToriskGrp( _
-      ByRef PI_frmSyori As ProgressForm, _
+      ByRef PI_frmSyori As FRM_COM09_001, _
       ByVal PI_IsAkaTenki As Boolean, _
       ByRef PO_ErrMsg As String) _
     As Integer
@@ -30,7 +30,7 @@ Partial Module JournalWorkModule
         Dim GyakuSiwakeFlg As Boolean
 
         Dim sSQL As String
-        Dim Err As CommonDefinitions.Com01Err
+        Dim Err As Com01Def.Com01Err
 
         Try
             PO_ErrMsg = ""

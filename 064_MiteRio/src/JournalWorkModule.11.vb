@@ -15,10 +15,10 @@ Partial Module JournalWorkModule
     '
     ' 備考:
     '********************************************************************************
-    Private Function ReadWkData_Uri_4_Gokei(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Uri_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim nRet As Integer = -255
-        Dim nDataCnt As CommonDefinitions.Com01Err
+        Dim nDataCnt As Com01Def.Com01Err
         Dim sSQL As String
 
         Dim dsWk As DataSet = Nothing
@@ -157,7 +157,7 @@ Partial Module JournalWorkModule
             ' On no data, nothing is appended and the not-found code is returned. On any other
             ' failure, nRet keeps -255.
             If nDataCnt <> 0 Then
-                If nDataCnt = CommonDefinitions.Com01Err.Inv Then
+                If nDataCnt = Com01Def.Com01Err.Inv Then
                     '******************************
                     '＊該当データ無し
                     '*****************************

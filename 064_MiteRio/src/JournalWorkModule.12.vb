@@ -9,11 +9,11 @@ Partial Module JournalWorkModule
     ''' PI_IsAkaTenki is True) and appends one record per grouped row to g_NykSiwake. Returns 0 on
     ''' success, 15 when the query returns Inv, -100 on cancel, and -255 on other failures.
     ''' </summary>
-    Private Function ReadWkData_Nyk_1_Denpyo(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Nyk_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
         ' Stays -255 when an exception is caught, because the Catch block sets only PO_ErrMsg.
         ReadWkData_Nyk_1_Denpyo = -255
 
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim rsWork As DataSet = Nothing
         Dim ii As Integer, idx As Integer, prv_idx As Integer
@@ -79,7 +79,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " INNER JOIN C84_DAIJIN AS DSM ON "
             strSQL = strSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Single quotes are doubled so the company code stays a valid SQL literal.
-            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   DSM.TENKI_KBN = " & 1 & ") "
 
             strSQL = strSQL & "WHERE "
@@ -129,9 +129,9 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " WK.DEN_YMD, WK.DATA_NO, WK.KASI_KMK, WK.DENKU_CD "
 
             rsWork = New DataSet
-            rtn = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, rsWork, "")
-            If (rtn <> CommonDefinitions.Com01Err.Success) Then
-                If (rtn = CommonDefinitions.Com01Err.Inv) Then
+            rtn = FK01.gcnnMain.ExecuteAdapter(strSQL, rsWork, "")
+            If (rtn <> Com01Def.Com01Err.Ok) Then
+                If (rtn = Com01Def.Com01Err.Inv) Then
                     ReadWkData_Nyk_1_Denpyo = 15
                 Else
                     PO_ErrMsg = "大臣仕訳ワーク(入金)の読み込みに失敗しました。"

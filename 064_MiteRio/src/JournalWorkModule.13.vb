@@ -30,13 +30,13 @@ Partial Module JournalWorkModule
   ' 作成日  : 09.11.24
   '--------------------------------------------------------------------------------
   Private Function ReadWkData_Nyk_2_DayGrp( _
-     ByRef PI_frmSyori As ProgressForm, _
+     ByRef PI_frmSyori As FRM_COM09_001, _
      ByVal PI_IsAkaTenki As Boolean, _
      ByRef PO_ErrMsg As String _
   ) As Integer
 
     Dim sSQL As String
-    Dim IRET As CommonDefinitions.Com01Err
+    Dim IRET As Com01Def.Com01Err
     Dim dataSet As DataSet
     Dim I As Integer
     Dim nDataCnt As Integer
@@ -62,7 +62,7 @@ Partial Module JournalWorkModule
       sSQL += "SELECT "
       sSQL += " SW.DEN_YMD, "
 
-      If gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+      If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
         sSQL += " SW.M28_DAIJIN_BMN, "
       Else
         ' The column is always selected so the row loop can read it in both modes. Without
@@ -110,21 +110,21 @@ Partial Module JournalWorkModule
       sSQL += "  (SW.DENKU_CD = DSM.DENKU_CD AND "
       ' Single quotes are doubled so the company code stays one SQL literal.
       sSQL += "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-      sSQL += "   DSM.TENKI_KBN = " & CStr(AppDefinitions.genmTenkiKbn.Nyukin) & ") "
+      sSQL += "   DSM.TENKI_KBN = " & CStr(FKDef.genmTenkiKbn.Nyukin) & ") "
       sSQL += "WHERE "
 
       ' Red-entry mode takes the rows whose DATA_KBN is not Syozoku and negates the sums. For
       ' example, a KIN total of 1200 is output as -1200.
       If PI_IsAkaTenki = True Then
-        sSQL += " SW.DATA_KBN <> " & CStr(AppDefinitions.genmDataKbn.Syozoku) & " "
+        sSQL += " SW.DATA_KBN <> " & CStr(FKDef.genmDataKbn.Syozoku) & " "
       Else
-        sSQL += " SW.DATA_KBN = " & CStr(AppDefinitions.genmDataKbn.Syozoku) & " "
+        sSQL += " SW.DATA_KBN = " & CStr(FKDef.genmDataKbn.Syozoku) & " "
       End If
 
       sSQL += "GROUP BY "
       sSQL += " SW.DEN_YMD, "
 
-      If gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+      If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
         sSQL += " SW.M28_DAIJIN_BMN, "
       End If
 
@@ -155,7 +155,7 @@ Partial Module JournalWorkModule
       ' either changes. Any other order would split one date into several vouchers.
       sSQL += "ORDER BY "
 
-      If gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+      If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
         sSQL += " WK.DEN_YMD, WK.M28_DAIJIN_BMN, WK.KASI_KMK, WK.DENKU_CD "
       Else
         sSQL += " WK.DEN_YMD, WK.KASI_KMK, WK.DENKU_CD "
@@ -166,7 +166,7 @@ Partial Module JournalWorkModule
       IRET = gcnnMain.ExecuteAdapter(sSQL, dataSet, "")
 
       If IRET <> 0 Then
-        If IRET = CommonDefinitions.Com01Err.Inv Then
+        If IRET = Com01Def.Com01Err.Inv Then
           ReadWkData_Nyk_2_DayGrp = 15
           Exit Try
         Else
@@ -207,7 +207,7 @@ Partial Module JournalWorkModule
           End If
 
           'ワークの金額符号が"-"の場合、逆仕訳とする
-          If CInt(.Item("KNG_FUGO")) = CInt(AppDefinitions.genmKingakuFugo.Minus) Then
+          If CInt(.Item("KNG_FUGO")) = CInt(FKDef.genmKingakuFugo.Minus) Then
             bGyakuSiwakeFlg = True
           Else
             bGyakuSiwakeFlg = False
@@ -223,7 +223,7 @@ Partial Module JournalWorkModule
           g_NykSiwake(nDataCnt).KARI_KMK = CStr(.Item("KARI_KMK"))
 
           '借方部費(科目補助)
-          If CInt(.Item("C84_KARI_HJO_FL")) = AppDefinitions.genmHjoFl.Hjo Then
+          If CInt(.Item("C84_KARI_HJO_FL")) = FKDef.genmHjoFl.Hjo Then
             ' PadLeft right-aligns to four characters, so "12" becomes "  12". Longer values are
             ' not cut.
             g_NykSiwake(nDataCnt).KARI_HJO = CStr(.Item("M24_DAIJIN_HJO")).Trim.PadLeft(4)
@@ -238,8 +238,8 @@ Partial Module JournalWorkModule
 
 
           '借方部門
-          If gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
-            If CInt(.Item("C84_KARI_BMN_FL")) = AppDefinitions.genmBmnFl.IwzBuka Then
+          If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
+            If CInt(.Item("C84_KARI_BMN_FL")) = FKDef.genmBmnFl.IwzBuka Then
               ' Takes the department from the current voucher key. This applies only when
               ' department output is on.
               g_NykSiwake(nDataCnt).KARI_BMN = stPreKey.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
@@ -275,7 +275,7 @@ Partial Module JournalWorkModule
           g_NykSiwake(nDataCnt).KASI_KMK = CStr(.Item("KASI_KMK"))
 
           '貸方部費(科目補助)
-          If CInt(.Item("C84_KASI_HJO_FL")) = AppDefinitions.genmHjoFl.Hjo Then
+          If CInt(.Item("C84_KASI_HJO_FL")) = FKDef.genmHjoFl.Hjo Then
             g_NykSiwake(nDataCnt).KASI_HJO = CStr(.Item("M24_DAIJIN_HJO")).Trim.PadLeft(4)
           Else
             g_NykSiwake(nDataCnt).KASI_HJO = Space(4)
@@ -286,8 +286,8 @@ Partial Module JournalWorkModule
           g_NykSiwake(nDataCnt).KASI_ZEI_HJO = g_NykSiwake(nDataCnt).KASI_HJO
 
           '貸方部門
-          If gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
-            If CInt(.Item("C84_KASI_BMN_FL")) = AppDefinitions.genmBmnFl.IwzBuka Then
+          If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
+            If CInt(.Item("C84_KASI_BMN_FL")) = FKDef.genmBmnFl.IwzBuka Then
               g_NykSiwake(nDataCnt).KASI_BMN = stPreKey.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
             Else
               g_NykSiwake(nDataCnt).KASI_BMN = CStr(.Item("C84_KASI_BMN"))
@@ -311,7 +311,7 @@ Partial Module JournalWorkModule
           ' With no master summary, the summary becomes the slip date followed by the receipt type
           ' name.
           If g_NykSiwake(nDataCnt).Summary = "" Then _
-             g_NykSiwake(nDataCnt).Summary = ToYMDFormat(stPreKey.VoucherDate, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & " " & _
+             g_NykSiwake(nDataCnt).Summary = ToYMDFormat(stPreKey.VoucherDate, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & _
                                          CStr(.Item("DENKU_RM")).Trim
 
           '付箋

@@ -25,9 +25,9 @@ Partial Module JournalWorkModule
     ''' Inv, -100 on cancel and -255 on any other failure. PI_IsAkaTenki selects the rows whose
     ''' DATA_KBN differs from Data and negates their sums.
     ''' </summary>
-    Private Function ReadWkData_Nyk_3_ToriskGrp(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Nyk_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        Dim iRtn As CommonDefinitions.Com01Err               'COM関数戻り値
+        Dim iRtn As Com01Def.Com01Err               'COM関数戻り値
         Dim sSql As String                          'SQL文
         Dim dsWorkAdp As DataSet = Nothing          '取得データセット
         Dim nNewMax As Integer
@@ -53,7 +53,7 @@ Partial Module JournalWorkModule
             sSql = sSql & " SW.TOKSK_CD, "            '得意先コード
             sSql = sSql & " SW.M32_DAIJIN_HJO, "      '得意先大臣補助科目
             sSql = sSql & " SW.M32_TOKSK_RM, "        '得意先略名
-            If (AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari) Then
+            If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                 sSql = sSql & " SW.M28_DAIJIN_BMN, "      '大臣部門コード
             Else
                 ' Keeps the column in the result so the row loop can read M28_DAIJIN_BMN in both
@@ -98,7 +98,7 @@ Partial Module JournalWorkModule
             sSql = sSql & " WF24_SIWAKE_NYK AS SW "
             sSql = sSql & " INNER JOIN C84_DAIJIN AS DSM ON "
             sSql = sSql & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
-            sSql = sSql & "   DSM.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' AND "
+            sSql = sSql & "   DSM.KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
             sSql = sSql & "   DSM.TENKI_KBN = " & CStr(3) & ") "
 
             sSql = sSql & "WHERE "
@@ -113,7 +113,7 @@ Partial Module JournalWorkModule
             sSql = sSql & " SW.TOKSK_CD, "            '得意先コード
             sSql = sSql & " SW.M32_DAIJIN_HJO, "      '得意先大臣補助科目
             sSql = sSql & " SW.M32_TOKSK_RM, "        '得意先略名
-            If (AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari) Then
+            If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                 sSql = sSql & " SW.M28_DAIJIN_BMN, "      '大臣部門コード
             End If
             sSql = sSql & " SW.DENKU_CD, "            '伝区コード
@@ -144,7 +144,7 @@ Partial Module JournalWorkModule
             sSql = sSql & "ORDER BY "
             ' The loop starts a new voucher whenever customer or department changes. These keys
             ' must lead the sort, or one customer would be split across several vouchers.
-            If (AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari) Then
+            If (FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari) Then
                 sSql = sSql & " WK.TOKSK_CD, WK.M28_DAIJIN_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 sSql = sSql & " WK.TOKSK_CD, WK.KASI_KMK, WK.DENKU_CD "
@@ -152,9 +152,9 @@ Partial Module JournalWorkModule
 
 
             dsWorkAdp = New DataSet
-            iRtn = AppGlobals.gcnnMain.ExecuteAdapter(sSql, dsWorkAdp, "")
-            If iRtn <> CommonDefinitions.Com01Err.Nml Then
-                If iRtn = CommonDefinitions.Com01Err.Inv Then
+            iRtn = FK01.gcnnMain.ExecuteAdapter(sSql, dsWorkAdp, "")
+            If iRtn <> Com01Def.Com01Err.Ok Then
+                If iRtn = Com01Def.Com01Err.Inv Then
                     ' No message is set for this code, so callers must handle 15 separately.
                     ReadWkData_Nyk_3_ToriskGrp = 15
                     Exit Function
@@ -191,7 +191,7 @@ Partial Module JournalWorkModule
                             udtGrp.VoucherDate = VoucherDateTo.Trim()
 
                         Else
-                            udtGrp.VoucherDate = DateConverter.Com06_99toDD(VoucherDateFrom.Trim())
+                            udtGrp.VoucherDate = Com06.Com06_99toDD(VoucherDateFrom.Trim())
                         End If
 
 
@@ -246,7 +246,7 @@ Partial Module JournalWorkModule
                     '7.税補助科目
                     g_NykSiwake(nNewMax).KARI_ZEI_HJO = g_NykSiwake(nNewMax).KARI_HJO
                     '8.部門
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(.Item("C84_KARI_BMN_FL")) = 1 Then
                             g_NykSiwake(nNewMax).KARI_BMN = udtGrp.BUKA_DAIJIN_BMN.Trim().PadLeft(4)
                         Else
@@ -285,7 +285,7 @@ Partial Module JournalWorkModule
                     '15.税補助科目
                     g_NykSiwake(nNewMax).KASI_ZEI_HJO = g_NykSiwake(nNewMax).KASI_HJO
                     '16.部門
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(.Item("C84_KASI_BMN_FL")) = 1 Then
                             g_NykSiwake(nNewMax).KASI_BMN = udtGrp.BUKA_DAIJIN_BMN.Trim().PadLeft(4)
                         Else

@@ -23,7 +23,7 @@ Partial Module JournalWorkModule
     ''' success, -100 on cancel and 15 when the read returns Inv. Any other failure or exception
     ''' keeps -255, with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function ReadWkData_Nyk_4_Gokei(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Nyk_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Const subname As String = "ReadWkData_Nyk_4_Gokei"
 
@@ -31,7 +31,7 @@ Partial Module JournalWorkModule
 
         Dim userSQL As String
         Dim rsWkData As DataSet = Nothing
-        Dim udt As CommonDefinitions.Com01Err
+        Dim udt As Com01Def.Com01Err
         Dim recCnt As Integer
         Dim outCnt As Integer
         Dim sySprgVal As Integer
@@ -144,8 +144,8 @@ Partial Module JournalWorkModule
             rsWkData = New DataSet
             udt = gcnnMain.ExecuteAdapter(userSQL, rsWkData, "")
 
-            If udt <> CommonDefinitions.Com01Err.Sucs Then
-                If udt = CommonDefinitions.Com01Err.Inv Then
+            If udt <> Com01Def.Com01Err.Ok Then
+                If udt = Com01Def.Com01Err.Inv Then
                     procStatus = 15
                 Else
                     PO_ErrMsg = "大臣仕訳ワーク(入金)の読み込みに失敗しました。"

@@ -3,7 +3,7 @@ Option Explicit On
 
 Partial Module JournalWorkModule
 
-    Private Function ReadWkData_Sir_1_Denpyo(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Sir_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim dtRow As DataRow
@@ -97,15 +97,15 @@ Partial Module JournalWorkModule
             ' Single quotes in the company code are doubled so the value stays one SQL string
             ' literal.
             strSQL += "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL += "   DSM.TENKI_KBN = " & AppDefinitions.genmTenkiKbn.Siwake & ") "
+            strSQL += "   DSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Siwake & ") "
 
             strSQL += "WHERE "
-            strSQL += " SW.KEIJO_FL = " & AppDefinitions.genmKeijo.Keijo & " AND "
+            strSQL += " SW.KEIJO_FL = " & FKDef.genmKeijo.Keijo & " AND "
             ' Drops rows where the tax process is KariKasi or SotoZei, tax is zero and the tax is
             ' held per slip.
-            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & AppDefinitions.genmTaxProcFl.KariKasi & ", " & AppDefinitions.genmTaxProcFl.SotoZei & ") AND " _
+            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.KariKasi & ", " & FKDef.genmTaxProcFl.SotoZei & ") AND " _
                    & " SW.ZEI = 0 AND" _
-                   & " SW.ZEIDEN_FL = " & AppDefinitions.genmZeidenFl.Denpyo & ") AND "
+                   & " SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Denpyo & ") AND "
 
             'AkaFlg(1:赤ﾃﾞｰﾀ含む,0:含まない)
             If PI_IsAkaTenki Then
@@ -170,8 +170,8 @@ Partial Module JournalWorkModule
             ds = New DataSet()
 
             Select Case gcnnMain.ExecuteAdapter(strSQL, ds, "")
-                Case CommonDefinitions.Com01Err.Nml
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
                     ReadWkData_Sir_1_Denpyo = 15
                     Exit Try
                 Case Else
@@ -214,7 +214,7 @@ Partial Module JournalWorkModule
                         GrpSave.TEKI_NM2 = CStr(.Item("TEKI_NM2")).Trim
                         GrpSave.TORISK_CD = CStr(.Item("SIRSK_CD")).Trim
                         '### 09/13/2011 ADD その他・現金売上対応 START ####
-                        GrpSave.TAX_PROC_FL = CType(.Item("TAX_PROC_FL"), AppDefinitions.genmTaxProcFl)
+                        GrpSave.TAX_PROC_FL = CType(.Item("TAX_PROC_FL"), FKDef.genmTaxProcFl)
 
                         GrpSave.TORISK_DAIJIN_HJO = CStr(.Item("M42_DAIJIN_HJO")).Trim
                         GrpSave.BUKA_DAIJIN_BMN = CStr(.Item("M28_DAIJIN_BMN")).Trim
@@ -240,7 +240,7 @@ Partial Module JournalWorkModule
                         '消費税額入力サポート対応_20110809
                         If CStr(dtRow.Item("DENKU_CD")).Trim = "114" Then     '仕入値引返品軽減_20110914
                             .KARI_KMK = CStr(dtRow.Item("M52_KARI_KMK")).Trim
-                            If CInt(dtRow.Item("M52_KARI_HJO_FL")) = AppDefinitions.genmHojoFl.Ari Then
+                            If CInt(dtRow.Item("M52_KARI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
                                 .KARI_HJO = CStr(dtRow.Item("M52_KARI_HJO")).Trim
                             Else
                                 .KARI_HJO = ""
@@ -249,7 +249,7 @@ Partial Module JournalWorkModule
                             .KARI_ZEI_HJO = .KARI_HJO
                         Else
                             .KARI_KMK = CStr(dtRow.Item("KARI_KMK"))
-                            If CInt(dtRow.Item("C84_KARI_HJO_FL")) = AppDefinitions.genmHojoFl.Ari Then
+                            If CInt(dtRow.Item("C84_KARI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
                                 ' The supplier sub-code is trimmed and right-aligned to width 4,
                                 ' e.g. "12" becomes "  12".
                                 .KARI_HJO = GrpSave.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
@@ -257,14 +257,14 @@ Partial Module JournalWorkModule
                                 .KARI_HJO = dtRow.Item("C84_KARI_HJO")
                             End If
                             .KARI_ZEI_KMK = dtRow.Item("KARI_ZEI_KMK")
-                            If CInt(dtRow.Item("KARI_ZEI_HJO_FL")) = AppDefinitions.genmHojoFl.Ari Then
+                            If CInt(dtRow.Item("KARI_ZEI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
                                 .KARI_ZEI_HJO = .KARI_HJO
                             Else
                                 ' Four spaces mean there is no sub-code on the tax line.
                                 .KARI_ZEI_HJO = Space(4)
                             End If
                         End If
-                        If CInt(dtRow.Item("C84_KARI_BMN_FL")) = AppDefinitions.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("C84_KARI_BMN_FL")) = FKDef.genmHojoFl.Ari Then
                             .KARI_BMN = GrpSave.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
                             .KARI_BMN = dtRow.Item("C84_KARI_BMN")
@@ -275,21 +275,21 @@ Partial Module JournalWorkModule
                         .KARI_GAK = CDec(dtRow.Item("KARI_GAK"))
                         .KARI_ZEI = CDec(dtRow.Item("KARI_ZEI"))
                         '売上値引処分対応_20140304
-                        .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, GrpSave.TAX_PROC_FL, CType(dtRow.Item("ZEIDEN_FL"), AppDefinitions.genmZeidenFl), bGyakuSiwakeFlg)
+                        .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, GrpSave.TAX_PROC_FL, CType(dtRow.Item("ZEIDEN_FL"), FKDef.genmZeidenFl), bGyakuSiwakeFlg)
 
                         .KASI_KMK = CStr(dtRow.Item("KASI_KMK"))
-                        If CInt(dtRow.Item("C84_KASI_HJO_FL")) = AppDefinitions.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("C84_KASI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
                             .KASI_HJO = GrpSave.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
                         Else
                             .KASI_HJO = dtRow.Item("C84_KASI_HJO")
                         End If
                         .KASI_ZEI_KMK = CStr(dtRow.Item("KASI_ZEI_KMK"))
-                        If CInt(dtRow.Item("KASI_ZEI_HJO_FL")) = AppDefinitions.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("KASI_ZEI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
                             .KASI_ZEI_HJO = .KASI_HJO
                         Else
                             .KASI_ZEI_HJO = Space(4)
                         End If
-                        If CInt(dtRow.Item("C84_KASI_BMN_FL")) = AppDefinitions.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("C84_KASI_BMN_FL")) = FKDef.genmHojoFl.Ari Then
                             .KASI_BMN = GrpSave.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
                             .KASI_BMN = dtRow.Item("C84_KASI_BMN")

@@ -17,14 +17,14 @@ Partial Module JournalWorkModule
     '　戻値：ステータスコード                  ( /O)0：正常終了, 0以外：異常終了
     '　備考：
     '----------------------------------------------------------------------------------------------------
-    Private Function ReadWkData_Sir_2_DayGrp(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadWkData_Sir_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001,
                                             ByVal PI_IsAkaTenki As Boolean,
                                             ByRef PO_ErrMsg As String) As Integer
 
         Const THIS_FUNC_NAME As String = "ReadWkData_Sir_2_DayGrp"
 
         Dim myReturn As Integer = -255 'ﾘﾀｰﾝ値 初期値(-255:ｼｽﾃﾑｴﾗｰ)
-        Dim udtError As CommonDefinitions.Com01Err    'ｴﾗｰ
+        Dim udtError As Com01Def.Com01Err    'ｴﾗｰ
 
         Dim strSQL As String   'SQL文
         Dim oraDB_ds As System.Data.DataSet = Nothing  'DB用レコードセット
@@ -52,7 +52,7 @@ Partial Module JournalWorkModule
             strSQL &= "SELECT "
             strSQL &= " SW.DEN_YMD, "
             'UPD 2009/08/18 START
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL &= " SW.M28_DAIJIN_BMN, "
             Else
                 strSQL &= " SPACE(4) AS M28_DAIJIN_BMN, "
@@ -116,7 +116,7 @@ Partial Module JournalWorkModule
             strSQL &= "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' literal.
-            strSQL &= "   DSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL &= "   DSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             ' Only master rows with TENKI_KBN 2 are joined, in both red and blue mode.
             strSQL &= "   DSM.TENKI_KBN = " & CStr(2) & ") "
 
@@ -140,7 +140,7 @@ Partial Module JournalWorkModule
             strSQL &= " SW.DEN_YMD, "
             ' The department is grouped only when it is on. Otherwise it is the constant SPACE(4)
             ' and is left out of GROUP BY.
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL &= " SW.M28_DAIJIN_BMN, "
             End If
             strSQL &= " SW.DENKU_CD, "
@@ -186,7 +186,7 @@ Partial Module JournalWorkModule
             strSQL &= "ORDER BY "
 
             'UPD 2009/08/18 START
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL &= " WK.DEN_YMD, WK.M28_DAIJIN_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 strSQL &= " WK.DEN_YMD, WK.KASI_KMK, WK.DENKU_CD "
@@ -195,12 +195,12 @@ Partial Module JournalWorkModule
 
             'SQL実行
             oraDB_ds = New System.Data.DataSet()
-            udtError = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, oraDB_ds, "")
+            udtError = FK01.gcnnMain.ExecuteAdapter(strSQL, oraDB_ds, "")
             '▼ 排他関連のERRメッセージ追加
-            If udtError <> CommonDefinitions.Com01Err.Suc Then
+            If udtError <> Com01Def.Com01Err.Ok Then
                 ' An exclusive-lock error returns 15 with no message. Any other DB error keeps
                 ' -255 and sets a message.
-                If udtError = CommonDefinitions.Com01Err.Inv Then
+                If udtError = Com01Def.Com01Err.Inv Then
                     myReturn = 15      '排他中
                 Else
                     'DBｴﾗｰ
@@ -246,7 +246,7 @@ Partial Module JournalWorkModule
                         key.VoucherNo = _journalSlipNo  'DEN_NOは採番する 
                         key.VoucherDate = CStr(.Item("DEN_YMD")).Trim
                         key.TORISK_CD = ""
-                        key.TAX_PROC_FL = AppDefinitions.genmTaxProcFl.Ico
+                        key.TAX_PROC_FL = FKDef.genmTaxProcFl.Ico
                         key.TORISK_DAIJIN_HJO = ""
                         key.BUKA_DAIJIN_BMN = CStr(.Item("M28_DAIJIN_BMN")).Trim 'ADD 2009/08/18
 
@@ -308,7 +308,7 @@ Partial Module JournalWorkModule
                         End If
 
                         'UPD 2009/08/18 START
-                        If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             If CInt(.Item("C84_KARI_BMN_FL")) = 1 Then
                                 ' Flag 1 takes the group's department, right-aligned to 4
                                 ' characters. For example, "12" becomes "  12".
@@ -326,7 +326,7 @@ Partial Module JournalWorkModule
                         .KARI_ZEI = CDec(.Item("KARI_ZEI"))
                         ' The tax flag is worked out before the sides are swapped below, so it
                         ' takes the reversal state as an argument.
-                        .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, key.TAX_PROC_FL, CType(CInt(.Item("ZEIDEN_FL")), AppDefinitions.genmZeidenFl), IsGyakuSiwake)
+                        .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, key.TAX_PROC_FL, CType(CInt(.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), IsGyakuSiwake)
 
                         '貸方
                         .KASI_KMK = CStr(.Item("KASI_KMK"))
@@ -340,7 +340,7 @@ Partial Module JournalWorkModule
                         End If
 
                         'UPD 2009/08/18 START
-                        If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                        If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                             If CInt(.Item("C84_KASI_BMN_FL")) = 1 Then
                                 .KASI_BMN = key.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                             Else
@@ -359,7 +359,7 @@ Partial Module JournalWorkModule
                         .Summary = CStr(.Item("C84_TEKIYOU")).Trim
                         ' A blank master summary is replaced by the voucher date with slashes
                         ' followed by DENKU_RM.
-                        If .Summary = "" Then .Summary = DateConverter.ToYMDFormat(key.VoucherDate, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(.Item("DENKU_RM")).Trim
+                        If .Summary = "" Then .Summary = Com06.ToYMDFormat(key.VoucherDate, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(.Item("DENKU_RM")).Trim
                         .FUSEN = CInt(.Item("C84_FUSEN"))
                         .DENSI_BUNSYO = CStr(.Item("C84_DENSI_BUNSYO")).Trim
                         .BillNo = ""

@@ -21,7 +21,7 @@ Partial Module JournalWorkModule
     '*---------------------------------------------------------------------
     '*      履歴             :
     '**********************************************************************
-    Private Function ReadWkData_Sir_3_ToriskGrp(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Sir_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         '*---------------------------------------------------
         '* ローカル定数定義
@@ -31,7 +31,7 @@ Partial Module JournalWorkModule
         '* Dimステートメントコメント
         '*---------------------------------------------------
         Dim nRet As Integer = -255
-        Dim r As CommonDefinitions.Com01Err
+        Dim r As Com01Def.Com01Err
         Dim sSql As String
         Dim rs As DataSet = Nothing
         Dim di As Integer
@@ -66,7 +66,7 @@ Partial Module JournalWorkModule
             sSql = sSql & " SW.SIRSK_CD, "
             sSql = sSql & " SW.TAX_PROC_FL, "
             sSql = sSql & " SW.M42_DAIJIN_HJO, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " SW.M28_DAIJIN_BMN, "
             Else
                 sSql = sSql & " SPACE(4) AS M28_DAIJIN_BMN, "
@@ -128,7 +128,7 @@ Partial Module JournalWorkModule
             sSql = sSql & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' literal.
-            sSql = sSql & "   DSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            sSql = sSql & "   DSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             sSql = sSql & "   DSM.TENKI_KBN = " & 3 & ") "
 
             sSql = sSql & "WHERE "
@@ -148,7 +148,7 @@ Partial Module JournalWorkModule
             ' When departments are off, the SPACE(4) constant is not grouped, so all
             ' departments fold into one total per supplier and tax class. Trimmed, that blank
             ' becomes "" for every row.
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " SW.M28_DAIJIN_BMN, "
             End If
             sSql = sSql & " SW.DENKU_CD, "
@@ -185,7 +185,7 @@ Partial Module JournalWorkModule
             ' produce no entry. KIN, ZEIOFF, ZEI and IKKATUZEI are not checked here.
             sSql = sSql & " NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) "
             sSql = sSql & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSql = sSql & " WK.SIRSK_CD, WK.TAX_PROC_FL, WK.M28_DAIJIN_BMN, WK.KASI_KMK, WK.DENKU_CD "
             Else
                 sSql = sSql & " WK.SIRSK_CD, WK.TAX_PROC_FL, WK.KASI_KMK, WK.DENKU_CD "
@@ -194,9 +194,9 @@ Partial Module JournalWorkModule
             rs = New DataSet
             ' Com01Err.Inv returns 15 with no message. Any other failure leaves the return
             ' value at -255 and sets a message.
-            r = AppGlobals.gcnnMain.ExecuteAdapter(sSql, rs, "")
+            r = FK01.gcnnMain.ExecuteAdapter(sSql, rs, "")
             If r <> 0 Then
-                If r = CommonDefinitions.Com01Err.Inv Then
+                If r = Com01Def.Com01Err.Inv Then
                     nRet = 15
                     Exit Try
                 Else
@@ -242,7 +242,7 @@ Partial Module JournalWorkModule
                     If g_nSyutuKjn = 0 Then
                         key.VoucherDate = VoucherDateTo.Trim      '伝票日付
                     Else
-                        key.VoucherDate = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)     '伝票日付
+                        key.VoucherDate = Com06.Com06_99toDD(VoucherDateFrom.Trim)     '伝票日付
                     End If
                     '-----取引先コード、課税区分が前レコードのものと違っていればそれも保管
                     key.TORISK_CD = CStr(objRow("SIRSK_CD")).Trim                    '取引先コード
@@ -305,7 +305,7 @@ Partial Module JournalWorkModule
 
                     ' Department codes are filled only when department output is on. Otherwise
                     ' they are four spaces, matching the SPACE(4) column in the query.
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(objRow("C84_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = key.BUKA_DAIJIN_BMN.Trim.PadLeft(4)                                      '借方部門コード
                         Else
@@ -331,7 +331,7 @@ Partial Module JournalWorkModule
                     Else
                         .KASI_ZEI_HJO = Space(4)                                                        '貸方補助コード（対象）
                     End If
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(objRow("C84_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = key.BUKA_DAIJIN_BMN.Trim.PadLeft(4)                                      '貸方部門コード
                         Else

@@ -24,12 +24,12 @@ Partial Module JournalWorkModule
     '   大臣仕訳ワーク(仕入)の読み込み(合計)
     '------------------------------------------------------------------------------------
     '   振替伝票1行単位でまとめて集計し、相手勘定科目、相手補助科目、消費税区分毎にまとめる。
-    Private Function ReadWkData_Sir_4_Gokei(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Sir_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
         ' Return codes are -255 for an exception or read failure, 15 for Inv, -100 for cancel, and
         ' 0 for success.
         ReadWkData_Sir_4_Gokei = -255   '戻り値初期化(未処理)
 
-        Dim nRtn As CommonDefinitions.Com01Err
+        Dim nRtn As Com01Def.Com01Err
         Dim sSQL As String
         Dim dsWk As DataSet = Nothing
         Dim nRecCnt As Integer
@@ -47,7 +47,7 @@ Partial Module JournalWorkModule
             sSQL = sSQL & "FROM "
             sSQL = sSQL & " ("
             sSQL = sSQL & "SELECT "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " SW.M28_DAIJIN_BMN, "
             Else
                 ' When departments are not split, a fixed blank column keeps M28_DAIJIN_BMN
@@ -107,7 +107,7 @@ Partial Module JournalWorkModule
             sSQL = sSQL & " WF24_SIWAKE_SIR AS SW "
             sSQL = sSQL & " INNER JOIN C84_DAIJIN AS DSM ON "
             sSQL = sSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
-            sSQL = sSQL & "   DSM.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' AND "
+            sSQL = sSQL & "   DSM.KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
             ' Only this company's purchase-type master rows join, so a slip type with no master
             ' row is dropped.
             sSQL = sSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.Sir & ") "
@@ -115,15 +115,15 @@ Partial Module JournalWorkModule
             sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijoFl.OK & " AND "
             ' Rows whose tax-processing flag is SomeKazei or KazeiPlusHikazei, with zero tax and a
             ' KeiyakuKazei voucher flag, are left out before summing.
-            sSQL = sSQL & " NOT (SW.TAX_PROC_FL IN ( " & AppDefinitions.genmTaxProcFl.SomeKazei & ", " & AppDefinitions.genmTaxProcFl.KazeiPlusHikazei & ") AND " &
-                " " & " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & AppDefinitions.genmZeidenFl.KeiyakuKazei & ") AND "
+            sSQL = sSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.SomeKazei & ", " & FKDef.genmTaxProcFl.KazeiPlusHikazei & ") AND " &
+                " " & " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.KeiyakuKazei & ") AND "
             If PI_IsAkaTenki = True Then
                 sSQL = sSQL & " SW.DATA_KBN <> " & genmDataKbn.Tujyo & " "
             Else
                 sSQL = sSQL & " SW.DATA_KBN = " & genmDataKbn.Tujyo & " "
             End If
             sSQL = sSQL & "GROUP BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sSQL = sSQL & " SW.M28_DAIJIN_BMN, "
             End If
             sSQL = sSQL & " SW.DENKU_CD, "
@@ -159,7 +159,7 @@ Partial Module JournalWorkModule
             ' Groups whose four debit and credit amounts all sum to zero produce no journal row.
             sSQL = sSQL & " NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) "
             sSQL = sSQL & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' The order must keep all rows of a department together, because the loop starts a
                 ' new slip each time the department code changes.
                 sSQL = sSQL & " WK.M28_DAIJIN_BMN, WK.KASI_KMK, WK.DENKU_CD "
@@ -167,9 +167,9 @@ Partial Module JournalWorkModule
                 sSQL = sSQL & " WK.KASI_KMK, WK.DENKU_CD "
             End If
             dsWk = New DataSet
-            nRtn = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, dsWk, "")
-            If nRtn <> CommonDefinitions.Com01Err.Normal Then
-                If nRtn = CommonDefinitions.Com01Err.Inv Then
+            nRtn = FK01.gcnnMain.ExecuteAdapter(sSQL, dsWk, "")
+            If nRtn <> Com01Def.Com01Err.Ok Then
+                If nRtn = Com01Def.Com01Err.Inv Then
                     ' Inv returns 15 and leaves PO_ErrMsg empty.
                     ReadWkData_Sir_4_Gokei = 15
                     Exit Function
@@ -206,10 +206,10 @@ Partial Module JournalWorkModule
                     If g_nSyutuKjn = genmSyutuKjn.KjTuki Then
                         udtGrpKey.VoucherDate = VoucherDateTo.Trim
                     Else
-                        udtGrpKey.VoucherDate = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)
+                        udtGrpKey.VoucherDate = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
                     udtGrpKey.TORISK_CD = ""
-                    udtGrpKey.TAX_PROC_FL = AppDefinitions.genmTaxProcFl.None
+                    udtGrpKey.TAX_PROC_FL = FKDef.genmTaxProcFl.None
                     udtGrpKey.TORISK_DAIJIN_HJO = ""
                     udtGrpKey.BUKA_DAIJIN_BMN = CStr(row("M28_DAIJIN_BMN")).Trim
                     nRow = 0
@@ -258,7 +258,7 @@ Partial Module JournalWorkModule
                         End If
                     End If
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(row("C84_KARI_BMN_FL")) = 1 Then
                             ' Uses the department from the grouping key, padded on the left to
                             ' four characters. For example, "12" becomes "  12".
@@ -277,7 +277,7 @@ Partial Module JournalWorkModule
                     ' TAX_PROC_FL is reset to None at every department break, so every row here
                     ' passes None.
                     .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, udtGrpKey.TAX_PROC_FL,
-                                                 CType(row("ZEIDEN_FL"), AppDefinitions.genmZeidenFl), GyakuSiwakeFlg)
+                                                 CType(row("ZEIDEN_FL"), FKDef.genmZeidenFl), GyakuSiwakeFlg)
 
                     .KASI_KMK = CStr(row("KASI_KMK"))
                     .KASI_HJO = Space(4)
@@ -288,7 +288,7 @@ Partial Module JournalWorkModule
                         .KASI_ZEI_HJO = Space(4)
                     End If
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(row("C84_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = udtGrpKey.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
@@ -313,7 +313,7 @@ Partial Module JournalWorkModule
                             ' are joined with "～", followed by the slip type name.
                             .Summary = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(row("DENKU_RM")).Trim
                         Else
-                            .Summary = Right(DateConverter.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(row("DENKU_RM")).Trim
+                            .Summary = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(row("DENKU_RM")).Trim
                         End If
                     End If
 

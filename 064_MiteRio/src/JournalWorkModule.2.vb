@@ -11,7 +11,7 @@ Partial Module JournalWorkModule
     Private Function Delete_WF24_SIWAKE_XXX_All(ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
         Dim nRet As Integer
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
 
         ' Failure is the default, so every early exit below returns this value.
         Delete_WF24_SIWAKE_XXX_All = -255
@@ -30,10 +30,10 @@ Partial Module JournalWorkModule
             ' nRet is reset before each call because RunSql takes it by reference.
             rtn = gcnnMain.RunSql(strSQL, nRet)
             Select Case rtn
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                 ' A lock failure gets its own message because this terminal or another one may
                 ' still be processing. The suffix tells the user which work table was locked.
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(大臣仕訳ワーク(売上))"
                     Exit Function
@@ -51,8 +51,8 @@ Partial Module JournalWorkModule
             nRet = 0
             rtn = gcnnMain.RunSql(strSQL, nRet)
             Select Case rtn
-                Case CommonDefinitions.Com01Err.Ok
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(大臣仕訳ワーク(入金))"
                     Exit Function
@@ -70,8 +70,8 @@ Partial Module JournalWorkModule
             nRet = 0
             rtn = gcnnMain.RunSql(strSQL, nRet)
             Select Case rtn
-                Case CommonDefinitions.Com01Err.Ok
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(大臣仕訳ワーク(仕入))"
                     Exit Function
@@ -89,8 +89,8 @@ Partial Module JournalWorkModule
             nRet = 0
             rtn = gcnnMain.RunSql(strSQL, nRet)
             Select Case rtn
-                Case CommonDefinitions.Com01Err.Ok
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                                 "(大臣仕訳ワーク(支払))"
                     Exit Function
@@ -136,7 +136,7 @@ Partial Module JournalWorkModule
             PO_ErrMsg = ""
 
             '「①大臣仕訳ワーク作成」
-            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 'マイナスデータ有り
                 nStepTime = 300
             Else
@@ -187,7 +187,7 @@ Partial Module JournalWorkModule
 
 
             '「③ワークの読込」
-            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 'マイナスデータ有り
                 nStepTime = 200
             Else
@@ -224,25 +224,25 @@ Partial Module JournalWorkModule
                 '伝票区分
                 If g_nUriTenkiKbn <> genmTenkiKbn.Nai Then
                     nPbrMax = nPbrMax + 100
-                    If gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+                    If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 200
                     End If
                 End If
                 If g_nNykTenkiKbn <> genmTenkiKbn.Nai Then
                     nPbrMax = nPbrMax + 100
-                    If gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+                    If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 100
                     End If
                 End If
                 If g_nSirTenkiKbn <> genmTenkiKbn.Nai Then
                     nPbrMax = nPbrMax + 100
-                    If gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+                    If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 200
                     End If
                 End If
                 If g_nShaTenkiKbn <> genmTenkiKbn.Nai Then
                     nPbrMax = nPbrMax + 100
-                    If gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+                    If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 100
                     End If
                 End If
@@ -281,13 +281,13 @@ Partial Module JournalWorkModule
     '備考：黒データを作成し、未発行かつ赤黒転記有りの場合は
     '      履歴テーブルのデータから赤データも作成する
     '---------------------------------------------------------------------
-    Private Function MakeWkData_Uri(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeWkData_Uri(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         ' Progress for this kind adds up to exactly 100 without reds, or 300 with reds, which must
         ' stay equal to nStepTime in SetStepInfo. Rows written before a failure or a cancel stay
         ' in the work table; nothing here removes them.
         Dim strSQL As String
         Dim nRet As Integer
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim ds1 As DataSet = Nothing
         Dim ds2 As DataSet = Nothing
         Dim findno As Integer
@@ -316,7 +316,7 @@ Partial Module JournalWorkModule
             '------------------------------------------------------------
             'WF24_SIWAKE_URI赤データ作成
             '------------------------------------------------------------
-            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 'アプリ上で赤黒テーブル作成
                 '------------------------------------------------------------
                 'WF24_SIWAKE_URIマイナスデータセレクト文
@@ -329,16 +329,16 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " WF24_SIWAKE_URI AS SW "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SW.LOG_FL = " & CommonDefinitions.LOG_FL.Rireki_NotDel & " AND "
-                strSQL = strSQL & " SW.TENSO_FL = " & CommonDefinitions.TENSO_FL.Mishori & " AND "
-                strSQL = strSQL & " SW.DATA_KBN = " & CommonDefinitions.DATA_KBN.Ureage & " "
+                strSQL = strSQL & " SW.LOG_FL = " & Com01Def.LOG_FL.Rireki_NotDel & " AND "
+                strSQL = strSQL & " SW.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " SW.DATA_KBN = " & Com01Def.DATA_KBN.Ureage & " "
 
                 ds1 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds1, "")
 
                 Select Case rtn
                     ' Inv is accepted alongside Ok rather than stopping the export.
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "大臣仕訳ワーク(売上)の読み込みに失敗しました。"
                         Exit Function
@@ -390,8 +390,8 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " DR11_URI_HD_LOG AS UHL "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " UHL.LOG_FL = " & CommonDefinitions.LOG_FL.Akadata & " AND "
-                strSQL = strSQL & " UHL.TENSO_FL = " & CommonDefinitions.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " UHL.LOG_FL = " & Com01Def.LOG_FL.Akadata & " AND "
+                strSQL = strSQL & " UHL.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
                 ' Single quotes in the company code are doubled so the value stays one SQL string
                 ' literal. Unlike the work-table query above, this query is limited to the current
                 ' company.
@@ -401,7 +401,7 @@ Partial Module JournalWorkModule
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds2, "")
 
                 Select Case rtn
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "売上履歴データヘッダの読み込みに失敗しました。"
                         Exit Function
@@ -475,12 +475,12 @@ Partial Module JournalWorkModule
     '備考：黒データを作成し、未発行かつ赤黒転記有りの場合は
     '      履歴テーブルのデータから赤データも作成する
     '---------------------------------------------------------------------
-    Private Function MakeWkData_Nyk(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeWkData_Nyk(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         ' Same flow and progress amounts as MakeWkData_Uri, using the receipt work table and
         ' DR71_NYUKN_HD_LOG.
         Dim strSQL As String
         Dim nRet As Integer
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim ds1 As DataSet = Nothing
         Dim ds2 As DataSet = Nothing
         Dim findno As Integer
@@ -506,7 +506,7 @@ Partial Module JournalWorkModule
             '------------------------------------------------------------
             'WF24_SIWAKE_NYK赤データ作成
             '------------------------------------------------------------
-            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 'アプリ上で赤黒テーブル作成
                 '------------------------------------------------------------
                 'WF24_SIWAKE_NYKマイナスデータセレクト文
@@ -517,15 +517,15 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " WF24_SIWAKE_NYK AS SW "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SW.LOG_FL = " & CommonDefinitions.LOG_FL.Rireki_NotDel & " AND "
-                strSQL = strSQL & " SW.TENSO_FL = " & CommonDefinitions.TENSO_FL.Mishori & " AND "
-                strSQL = strSQL & " SW.DATA_KBN = " & CommonDefinitions.DATA_KBN.Ureage & " "
+                strSQL = strSQL & " SW.LOG_FL = " & Com01Def.LOG_FL.Rireki_NotDel & " AND "
+                strSQL = strSQL & " SW.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " SW.DATA_KBN = " & Com01Def.DATA_KBN.Ureage & " "
 
                 ds1 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds1, "")
 
                 Select Case rtn
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "大臣仕訳ワーク(入金)の読み込みに失敗しました。"
                         Exit Function
@@ -569,15 +569,15 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " DR71_NYUKN_HD_LOG AS NHL "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " NHL.LOG_FL = " & CommonDefinitions.LOG_FL.Akadata & " AND "
-                strSQL = strSQL & " NHL.TENSO_FL = " & CommonDefinitions.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " NHL.LOG_FL = " & Com01Def.LOG_FL.Akadata & " AND "
+                strSQL = strSQL & " NHL.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
                 strSQL = strSQL & " NHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
                 ds2 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds2, "")
 
                 Select Case rtn
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "入金履歴データヘッダの読み込みに失敗しました。"
                         Exit Function
@@ -645,12 +645,12 @@ Partial Module JournalWorkModule
     '備考：黒データを作成し、未発行かつ赤黒転記有りの場合は
     '      履歴テーブルのデータから赤データも作成する
     '---------------------------------------------------------------------
-    Private Function MakeWkData_Sir(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeWkData_Sir(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         ' Same flow and progress amounts as MakeWkData_Uri, using the purchase work table and
         ' DR31_SIR_HD_LOG.
         Dim strSQL As String
         Dim nRet As Integer
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim ds1 As DataSet = Nothing
         Dim ds2 As DataSet = Nothing
         Dim findno As Integer
@@ -676,7 +676,7 @@ Partial Module JournalWorkModule
             '------------------------------------------------------------
             'WF24_SIWAKE_SIR赤データ作成
             '------------------------------------------------------------
-            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+            If g_nOutKbn = genmOutKbn.Unissued And gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 'アプリ上で赤黒テーブル作成
                 '------------------------------------------------------------
                 'WF24_SIWAKE_SIRマイナスデータセレクト文
@@ -687,15 +687,15 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " WF24_SIWAKE_SIR AS SW "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SW.LOG_FL = " & CommonDefinitions.LOG_FL.Rireki_NotDel & " AND "
-                strSQL = strSQL & " SW.TENSO_FL = " & CommonDefinitions.TENSO_FL.Mishori & " AND "
-                strSQL = strSQL & " SW.DATA_KBN = " & CommonDefinitions.DATA_KBN.Ureage & " "
+                strSQL = strSQL & " SW.LOG_FL = " & Com01Def.LOG_FL.Rireki_NotDel & " AND "
+                strSQL = strSQL & " SW.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " SW.DATA_KBN = " & Com01Def.DATA_KBN.Ureage & " "
 
                 ds1 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds1, "")
 
                 Select Case rtn
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "大臣仕訳ワーク(仕入)の読み込みに失敗しました。"
                         Exit Function
@@ -737,15 +737,15 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " DR31_SIR_HD_LOG AS SHL "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SHL.LOG_FL = " & CommonDefinitions.LOG_FL.Akadata & " AND "
-                strSQL = strSQL & " SHL.TENSO_FL = " & CommonDefinitions.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " SHL.LOG_FL = " & Com01Def.LOG_FL.Akadata & " AND "
+                strSQL = strSQL & " SHL.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
                 strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
                 ds2 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds2, "")
 
                 Select Case rtn
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "仕入履歴データヘッダの読み込みに失敗しました。"
                         Exit Function

@@ -34,7 +34,7 @@ Partial Module JournalWorkModule
     '       -255  = 異常
     '---------------------------------------------------------------------------------------------------
     Private Function ReadWkData_Sha_1_Denpyo(
-                            ByRef PI_frmSyori As ProgressForm,
+                            ByRef PI_frmSyori As FRM_COM09_001,
                             PI_IsAkaTenki As Boolean,
                             ByRef PO_ErrMsg As String,
                             Optional PI_MiharaiKariKmk As String = "",
@@ -42,7 +42,7 @@ Partial Module JournalWorkModule
                              ) As Integer
 
         Dim intRtn As Integer = -255
-        Dim com01d_BASE_Err As CommonDefinitions.Com01Err
+        Dim com01d_BASE_Err As Com01Def.Com01Err
         Dim bytMsg As String
         Dim sqlAdp As DataSet = Nothing
         ' New entries are appended after whatever the buffer already holds, so earlier
@@ -124,7 +124,7 @@ Partial Module JournalWorkModule
             bytMsg += "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the value stays one SQL string
             ' literal.
-            bytMsg += "   DSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            bytMsg += "   DSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             bytMsg += "   DSM.TENKI_KBN = " & CInt(1) & ") "
             bytMsg += "WHERE "
             ' Red-entry runs read only rows with DATA_KBN other than 0, and normal runs only
@@ -174,9 +174,9 @@ Partial Module JournalWorkModule
             sqlAdp = New DataSet()
             ' Inv is mapped to 15 (no data). Any other non-zero result returns -255 with a
             ' message.
-            com01d_BASE_Err = AppGlobals.gcnnMain.ExecuteAdapter(bytMsg, sqlAdp, "")
+            com01d_BASE_Err = FK01.gcnnMain.ExecuteAdapter(bytMsg, sqlAdp, "")
             If com01d_BASE_Err <> 0 Then
-                If com01d_BASE_Err = CommonDefinitions.Com01Err.Inv Then
+                If com01d_BASE_Err = Com01Def.Com01Err.Inv Then
                     intRtn = 15
                     Return intRtn
                 Else

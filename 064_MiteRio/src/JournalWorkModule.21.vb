@@ -23,7 +23,7 @@ Partial Module JournalWorkModule
     ''' 大臣仕訳(支払)の読込
     ''' </summary>
     '''=========================================================================
-    Private Function ReadWkData_Sha_2_DayGrp(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadWkData_Sha_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001,
                                              ByVal PI_IsAkaTenki As Boolean,
                                              ByRef PO_ErrMsg As String,
                                              Optional PI_MiharaiKariKmk As String = "",
@@ -36,7 +36,7 @@ Partial Module JournalWorkModule
         Dim dtsWk As DataSet = Nothing
         Dim rsWk As DataRow
         Dim strSQL As String
-        Dim cmErr As CommonDefinitions.Com01Err
+        Dim cmErr As Com01Def.Com01Err
         Dim rtn As Integer = -255
         ' New records go after whatever g_ShaSiwake already holds, so the caller must allocate
         ' the array before this call. For example, an array ending at index 4 makes the first
@@ -57,7 +57,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " ("
             strSQL = strSQL & "SELECT "
             strSQL = strSQL & " SW.DEN_YMD, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_DAIJIN_BMN, "
             Else
                 ' With departments off, every row gets the same four spaces here. After Trim
@@ -105,7 +105,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " INNER JOIN C84_DAIJIN AS DSM ON "
             strSQL = strSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Quotes are doubled so the company code stays a single SQL literal.
-            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   DSM.TENKI_KBN = " & 2 & ") "
 
             strSQL = strSQL & "WHERE "
@@ -119,7 +119,7 @@ Partial Module JournalWorkModule
 
             strSQL = strSQL & "GROUP BY "
             strSQL = strSQL & " SW.DEN_YMD, "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_DAIJIN_BMN, "
             End If
             strSQL = strSQL & " SW.DENKU_CD, "
@@ -148,7 +148,7 @@ Partial Module JournalWorkModule
             ' together. Otherwise one day would be split into several vouchers, each with its
             ' own accrual entry.
             strSQL = strSQL & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 '** ソート順："伝票日付","部科大臣分類名称","借方科目コード","伝区コード"
                 strSQL = strSQL & " WK.DEN_YMD, WK.M28_DAIJIN_BMN, WK.KARI_KMK, WK.DENKU_CD "
             Else
@@ -157,10 +157,10 @@ Partial Module JournalWorkModule
 
             dtsWk = New DataSet
 
-            cmErr = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dtsWk, "")
+            cmErr = FK01.gcnnMain.ExecuteAdapter(strSQL, dtsWk, "")
             Select Case cmErr
-                Case CommonDefinitions.Com01Err.Ok
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok
+                Case Com01Def.Com01Err.Inv
                     rtn = 15
                     Exit Try
                 Case Else
@@ -255,7 +255,7 @@ Partial Module JournalWorkModule
                     End If
                     .KARI_ZEI_KMK = CType(rsWk.Item("KARI_KMK"), String)
                     .KARI_ZEI_HJO = .KARI_HJO
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CType(rsWk.Item("C84_KARI_BMN_FL"), Integer) = 1 Then
                             ' Flag 1 takes the group's department. Otherwise the fixed
                             ' department from C84_DAIJIN is used as is.
@@ -282,7 +282,7 @@ Partial Module JournalWorkModule
                     End If
                     .KASI_ZEI_KMK = CType(rsWk.Item("KASI_KMK"), String)
                     .KASI_ZEI_HJO = .KASI_HJO
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CType(rsWk.Item("C84_KASI_BMN_FL"), Integer) = 1 Then
                             .KASI_BMN = keyDjnShaDayGrp.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
@@ -311,7 +311,7 @@ Partial Module JournalWorkModule
                     ' space, and the voucher-code name.
                     If .Summary = "" Then
                         '** 摘要が空白なら、伝票日付＋伝区名称から設定する
-                        .Summary = DateConverter.ToYMDFormat(keyDjnShaDayGrp.VoucherDate, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) _
+                        .Summary = Com06.ToYMDFormat(keyDjnShaDayGrp.VoucherDate, Com06.FORMAT_DATE_TYPE.SLASH_YMD) _
                                    & " " & CType(rsWk.Item("DENKU_RM"), String).Trim
                     End If
                     .FUSEN = CType(rsWk.Item("C84_FUSEN"), Integer)
@@ -439,7 +439,7 @@ Partial Module JournalWorkModule
             .KASI_ZEI = 0
             .KASI_ZEI_FL = JournalTaxFlag.Exclude
 
-            .Summary = DateConverter.ToYMDFormat(PI_GrpKey.VoucherDate, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD)
+            .Summary = Com06.ToYMDFormat(PI_GrpKey.VoucherDate, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             .FUSEN = 0
             .DENSI_BUNSYO = ""
 

@@ -18,7 +18,7 @@ Partial Module JournalWorkModule
     '   ワークから社員分仕訳ファイル(支払)を作成する
     '       (PI_IsAkaTenki : 赤で計上されくる科目はマイナスで作る)
     '------------------------------------------------------------------
-    Private Function ReadWkData_Sha_3_ToriskGrp(ByRef PI_frmSyori As ProgressForm, _
+    Private Function ReadWkData_Sha_3_ToriskGrp(ByRef PI_frmSyori As FRM_COM09_001, _
                                    ByVal PI_IsAkaTenki As Boolean, _
                                    ByRef PO_ErrMsg As String, _
                                    Optional ByVal PI_MiharaiKariKmk As String = "", _

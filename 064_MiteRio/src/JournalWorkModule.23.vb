@@ -12,7 +12,7 @@ Partial Module JournalWorkModule
     '        -100:処理を中止した
     '       -255:パラメタエラー 
 
-    Private Function ReadWkData_Sha_4_Gokei(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadWkData_Sha_4_Gokei(ByRef PI_frmSyori As FRM_COM09_001,
                                        ByVal PI_IsAkaTenki As Boolean,
                                        ByRef PO_ErrMsg As String,
                                        Optional ByVal PI_MiharaiKariKmk As String = "",
@@ -28,7 +28,7 @@ Partial Module JournalWorkModule
         Dim CNT As Integer = 0
         Dim sBukaDaimonKin As Decimal = 0
         Dim GrpKey As New typGrpKey
-        Dim execResult As CommonDefinitions.Com01Err
+        Dim execResult As Com01Def.Com01Err
 
         Try
 
@@ -45,7 +45,7 @@ Partial Module JournalWorkModule
 
             strSQL = strSQL & "SELECT "
 
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_DAIJIN_BMN, "
             Else
                 strSQL = strSQL & " SPACE(4) AS M28_DAIJIN_BMN, "
@@ -89,7 +89,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " INNER JOIN C84_DAIJIN AS DSM ON "
             strSQL = strSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so they stay inside the SQL literal.
-            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   DSM.TENKI_KBN = " & 4 & ") "
             strSQL = strSQL & "WHERE "
 
@@ -105,7 +105,7 @@ Partial Module JournalWorkModule
 
             strSQL = strSQL & "GROUP BY "
 
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_DAIJIN_BMN, "
             End If
             strSQL = strSQL & " SW.DENKU_CD, "
@@ -136,7 +136,7 @@ Partial Module JournalWorkModule
 
             strSQL = strSQL & "ORDER BY "
 
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' Groups are found by a change in department between rows, so department must lead
                 ' the sort. Otherwise one department would be split across several vouchers.
                 strSQL = strSQL & " WK.M28_DAIJIN_BMN, WK.KARI_KMK, WK.DENKU_CD "
@@ -146,11 +146,11 @@ Partial Module JournalWorkModule
 
             dsList = New DataSet
 
-            execResult = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dsList, "")
+            execResult = FK01.gcnnMain.ExecuteAdapter(strSQL, dsList, "")
             If execResult <> 0 Then
                 ' Com01Err.Inv returns 15 and leaves PO_ErrMsg empty. Any other failure keeps -255
                 ' and sets a message.
-                If execResult = CommonDefinitions.Com01Err.Inv Then
+                If execResult = Com01Def.Com01Err.Inv Then
                     ReadWkData_Sha_4_Gokei = 15
                 Else
                     PO_ErrMsg = "大臣仕訳ワーク(支払)の読み込みに失敗しました。"
@@ -197,7 +197,7 @@ Partial Module JournalWorkModule
                         GrpKey.VoucherDate = VoucherDateTo.Trim
                     Else
                         '-- 末日出力がONでないなら開始日から締日を求める
-                        GrpKey.VoucherDate = DateConverter.Com06_99toDD(VoucherDateFrom.Trim)
+                        GrpKey.VoucherDate = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
 
                     GrpKey.TORISK_CD = ""
@@ -246,7 +246,7 @@ Partial Module JournalWorkModule
                     .KARI_ZEI_KMK = CStr(wkRow.Item("KARI_KMK"))
                     .KARI_ZEI_HJO = .KARI_HJO
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(wkRow.Item("C84_KARI_BMN_FL")) = 1 Then
                             ' With the flag at 1 the group's department is used, right-aligned to
                             ' 4. Otherwise the master's fixed department is copied as stored.
@@ -274,7 +274,7 @@ Partial Module JournalWorkModule
                     .KASI_ZEI_KMK = CStr(wkRow.Item("KASI_KMK"))
                     .KASI_ZEI_HJO = .KASI_HJO
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(wkRow.Item("C84_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = GrpKey.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
@@ -309,7 +309,7 @@ Partial Module JournalWorkModule
                         If g_nSyutuKjn = 0 Then
                             .Summary = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(wkRow.Item("DENKU_RM")).Trim
                         Else
-                            .Summary = Right(DateConverter.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(wkRow.Item("DENKU_RM")).Trim
+                            .Summary = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(wkRow.Item("DENKU_RM")).Trim
                         End If
 
                     End If
@@ -520,8 +520,8 @@ Partial Module JournalWorkModule
     '
     '戻り値：JournalTaxFlag - 分離
     Private Function GetKasiZeiFl(ByVal PI_TenkiKbn As genmTenkiKbn, _
-                                    ByVal PI_TaxProcFl As AppDefinitions.genmTaxProcFl, _
-                                    ByVal PI_ZeidenFl As AppDefinitions.genmZeidenFl, _
+                                    ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+                                    ByVal PI_ZeidenFl As FKDef.genmZeidenFl, _
                                     ByVal PI_IsGyakuSiwake As Boolean) As JournalTaxFlag
 
         ' None is only the initial value; every branch overwrites it. The result never depends on
@@ -534,10 +534,10 @@ Partial Module JournalWorkModule
             Case genmTenkiKbn.Denpyo, genmTenkiKbn.ToriskGrp
                 Select Case PI_TaxProcFl
                     '-- 外税時は明細ー伝票消費税区分に従う
-                    Case AppDefinitions.genmTaxProcFl.SeiqSoto
-                        If AppGlobals.gunyZEI_SANSYUTU = AppDefinitions.genmZeiSansyutu.Gyou Then
+                    Case FKDef.genmTaxProcFl.SeiqSoto
+                        If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
                             '-- 行別計算時
-                            If PI_ZeidenFl = AppDefinitions.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 GetKasiZeiFl = JournalTaxFlag.Komi
                             Else
                                 If PI_IsGyakuSiwake = True Then
@@ -552,7 +552,7 @@ Partial Module JournalWorkModule
                         Else
                             '-- 伝票別計算時
 
-                            If PI_ZeidenFl = AppDefinitions.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 GetKasiZeiFl = JournalTaxFlag.Komi
                             Else
                                 If PI_IsGyakuSiwake = True Then
@@ -567,7 +567,7 @@ Partial Module JournalWorkModule
 
 
                         '-- 外伝税時は消費税分離
-                    Case AppDefinitions.genmTaxProcFl.DenSoto, AppDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
 
                         If PI_IsGyakuSiwake = True Then
                             '--  逆仕訳時
@@ -580,7 +580,7 @@ Partial Module JournalWorkModule
 
 
                         '-- 内税時は消費税込
-                    Case AppDefinitions.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenUti
                         If PI_IsGyakuSiwake = True Then
                             '--  逆仕訳時
                             GetKasiZeiFl = JournalTaxFlag.Komi
@@ -604,7 +604,7 @@ Partial Module JournalWorkModule
 
                 '-- 個別作成時は必ず消費税込
             Case Else
-                If PI_ZeidenFl = AppDefinitions.genmZeidenFl.ZeiLine Then
+                If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                     GetKasiZeiFl = JournalTaxFlag.Komi
                 Else
                     If PI_IsGyakuSiwake = True Then
@@ -629,8 +629,8 @@ Partial Module JournalWorkModule
     '
     '戻り値：JournalTaxFlag - 分離 
     Private Function GetKariZeiFl(ByVal PI_TenkiKbn As genmTenkiKbn, _
-                                    ByVal PI_TaxProcFl As AppDefinitions.genmTaxProcFl, _
-                                    ByVal PI_ZeidenFl As AppDefinitions.genmZeidenFl, _
+                                    ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+                                    ByVal PI_ZeidenFl As FKDef.genmZeidenFl, _
                                     ByVal PI_IsGyakuSiwake As Boolean) As JournalTaxFlag
 
         ' Same as the credit version except for DenSoto/DenMeisaiSoto, which give Komi for ZeiLine
@@ -641,10 +641,10 @@ Partial Module JournalWorkModule
             Case genmTenkiKbn.Denpyo, genmTenkiKbn.ToriskGrp
                 Select Case PI_TaxProcFl
                     '-- 外税時は明細ー伝票消費税区分に従う
-                    Case AppDefinitions.genmTaxProcFl.SeiqSoto
-                        If AppGlobals.gunyZEI_SANSYUTU = AppDefinitions.genmZeiSansyutu.Gyou Then
+                    Case FKDef.genmTaxProcFl.SeiqSoto
+                        If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
                             '-- 行別計算時
-                            If PI_ZeidenFl = AppDefinitions.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 '-- 一般伝票の場合：込み
                                 '-- 逆仕訳を行わない　：込み
                                 '-- 逆仕訳を行う　　　：込み
@@ -661,7 +661,7 @@ Partial Module JournalWorkModule
 
                         Else
                             '-- 伝票別計算時
-                            If PI_ZeidenFl = AppDefinitions.genmZeidenFl.ZeiLine Then
+                            If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                                 GetKariZeiFl = JournalTaxFlag.Komi
                             Else
                                 If PI_IsGyakuSiwake = True Then
@@ -675,11 +675,11 @@ Partial Module JournalWorkModule
                         End If
 
                         '-- 外伝税時は消費税分離
-                    Case AppDefinitions.genmTaxProcFl.DenSoto, AppDefinitions.genmTaxProcFl.DenMeisaiSoto
+                    Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
 
                         ' Here the debit side follows ZeiLine, unlike GetKasiZeiFl, which always
                         ' returns Exclude for these values.
-                        If PI_ZeidenFl = AppDefinitions.genmZeidenFl.ZeiLine Then
+                        If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                             GetKariZeiFl = JournalTaxFlag.Komi
                         Else
                             If PI_IsGyakuSiwake = True Then
@@ -692,7 +692,7 @@ Partial Module JournalWorkModule
                         End If
 
                         '-- 内税時は消費税込
-                    Case AppDefinitions.genmTaxProcFl.DenUti
+                    Case FKDef.genmTaxProcFl.DenUti
                         If PI_IsGyakuSiwake = True Then
                             '--  逆仕訳時
                             '最終出力については 消費税ソート（支払手形の為）のみを行う
@@ -712,7 +712,7 @@ Partial Module JournalWorkModule
                 End Select
                 '-- 個別作成時は必ず消費税込
             Case Else
-                If PI_ZeidenFl = AppDefinitions.genmZeidenFl.ZeiLine Then
+                If PI_ZeidenFl = FKDef.genmZeidenFl.ZeiLine Then
                     GetKariZeiFl = JournalTaxFlag.Komi
                 Else
                     If PI_IsGyakuSiwake = True Then

@@ -539,7 +539,7 @@ Partial Module JournalWorkModule
    ''' </summary>
    ''' <returns></returns>
    ''' <remarks></remarks>
-   Private Function Update_D11_URI_HD_All(ByRef PI_frmSyori As ProgressForm, _
+   Private Function Update_D11_URI_HD_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                           ByRef PO_ErrMsg As String) As Integer
 
       Const THIS_PROC_NAME As String = "Update_D11_URI_HD_All"
@@ -580,9 +580,9 @@ Partial Module JournalWorkModule
          ' A lock error gets its own message. Any other result apart from NoErr counts as a
          ' failure.
          Select Case gcnnMain.RunSql(strSql, nCount)
-            Case CommonDefinitions.Com01Err.NoErr
+            Case Com01Def.Com01Err.Ok
 
-            Case CommonDefinitions.Com01Err.LockErr
+            Case Com01Def.Com01Err.LockErr
                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                            "(売上データヘッダ)"
                Exit Function
@@ -620,7 +620,7 @@ Partial Module JournalWorkModule
    ''' </summary>
    ''' <returns></returns>
    ''' <remarks></remarks>
-   Private Function Update_DR11_URI_HD_LOG_All(ByRef PI_frmSyori As ProgressForm, _
+   Private Function Update_DR11_URI_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                ByRef PO_ErrMsg As String) As Integer
 
       Const THIS_PROC_NAME As String = "Update_DR11_URI_HD_LOG_All"
@@ -651,9 +651,9 @@ Partial Module JournalWorkModule
 
          Dim nCount As Integer = 0
          Select Case gcnnMain.RunSql(strSql, nCount)
-            Case CommonDefinitions.Com01Err.NoErr
+            Case Com01Def.Com01Err.Ok
 
-            Case CommonDefinitions.Com01Err.LockErr
+            Case Com01Def.Com01Err.LockErr
                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                            "(売上履歴データヘッダ)"
                Exit Function
@@ -692,7 +692,7 @@ Partial Module JournalWorkModule
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-   Private Function Update_D11_URI_HD_All_Off(ByRef PI_frmSyori As ProgressForm, _
+   Private Function Update_D11_URI_HD_All_Off(ByRef PI_frmSyori As FRM_COM09_001, _
                                        ByRef PO_ErrMsg As String) As Integer
 
       Const THIS_PROC_NAME As String = "Update_D11_URI_HD_All_Off"
@@ -724,9 +724,9 @@ Partial Module JournalWorkModule
 
          Dim nCount As Integer = 0
          Select Case gcnnMain.RunSql(strSql, nCount)
-            Case CommonDefinitions.Com01Err.NoErr
+            Case Com01Def.Com01Err.Ok
 
-            Case CommonDefinitions.Com01Err.LockErr
+            Case Com01Def.Com01Err.LockErr
                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                            "(売上データヘッダ)"
                Exit Function
@@ -763,7 +763,7 @@ Partial Module JournalWorkModule
    ''' </summary>
    ''' <returns></returns>
    ''' <remarks></remarks>
-   Private Function Update_D71_NYUKN_HD_All(ByRef PI_frmSyori As ProgressForm, _
+   Private Function Update_D71_NYUKN_HD_All(ByRef PI_frmSyori As FRM_COM09_001, _
                                ByRef PO_ErrMsg As String) As Integer
 
       Const THIS_PROC_NAME As String = "Update_D71_NYUKN_HD_All"
@@ -795,9 +795,9 @@ Partial Module JournalWorkModule
 
          Dim nCount As Integer = 0
          Select Case gcnnMain.RunSql(strSql, nCount)
-            Case CommonDefinitions.Com01Err.NoErr
+            Case Com01Def.Com01Err.Ok
 
-            Case CommonDefinitions.Com01Err.LockErr
+            Case Com01Def.Com01Err.LockErr
                PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & _
                            "(入金データヘッダ)"
                Exit Function

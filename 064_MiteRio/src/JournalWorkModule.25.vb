@@ -21,7 +21,7 @@ Partial Module JournalWorkModule
     '　機　能：売掛の「仕訳済フラグ」を更新する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Private Function Update_DR71_NYUKN_HD_LOG_All(ByRef PI_frmSyori As ProgressForm _
+    Private Function Update_DR71_NYUKN_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByRef PO_ErrMsg As String) As Integer
 
         ' Every Exit Function before the last line leaves the result at -255. Only reaching
@@ -33,7 +33,7 @@ Partial Module JournalWorkModule
             '---------------------------------------------------------------------------
             'データベースの更新　DRの方
             '---------------------------------------------------------------------------
-            Dim nRtn As CommonDefinitions.Com01Err
+            Dim nRtn As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = ""
@@ -46,7 +46,7 @@ Partial Module JournalWorkModule
             sSql = sSql & "FROM "
             sSql = sSql & " DR71_NYUKN_HD_LOG AS NHL "
             sSql = sSql & " INNER JOIN WF24_SIWAKE_NYK AS SW ON "
-            sSql = sSql & "  (NHL.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' AND "
+            sSql = sSql & "  (NHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' AND "
             ' The log table is joined on DATA_NO alone, so every log row with that data number
             ' is updated, not a single version.
             sSql = sSql & "   NHL.DATA_NO = SW.DATA_NO) "
@@ -54,13 +54,13 @@ Partial Module JournalWorkModule
             ' Only work rows at _0_TENSO_IRAI or _2_JIKKOU_ZUMI are taken. Headers whose work
             ' rows are in any other state are left as they are.
             sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
-            sSql = sSql & " NHL.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' "
-            nRtn = AppGlobals.gcnnMain.RunSql(sSql, 0)
-            If nRtn = CommonDefinitions.Com01Err.LockErr Then
+            sSql = sSql & " NHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
+            nRtn = FK01.gcnnMain.RunSql(sSql, 0)
+            If nRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                         & vbNewLine & "(入金履歴データヘッダ)"
                 Exit Function
-            ElseIf nRtn <> CommonDefinitions.Com01Err.Normal Then
+            ElseIf nRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "入金履歴データヘッダの更新に失敗しました。"
                 Exit Function
             End If
@@ -94,7 +94,7 @@ Partial Module JournalWorkModule
     '　機　能：買掛の「仕訳済フラグ」を更新する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Private Function Update_D31_SIR_HD_All(ByRef PI_frmSyori As ProgressForm _
+    Private Function Update_D31_SIR_HD_All(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByRef PO_ErrMsg As String) As Integer
 
         Update_D31_SIR_HD_All = -255
@@ -104,7 +104,7 @@ Partial Module JournalWorkModule
             '---------------------------------------------------------------------------
             'データベースの更新　統合INの方
             '---------------------------------------------------------------------------
-            Dim nRtn As CommonDefinitions.Com01Err
+            Dim nRtn As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = ""
@@ -115,7 +115,7 @@ Partial Module JournalWorkModule
             sSql = sSql & "FROM "
             sSql = sSql & " D31_SIR_HD AS SH "
             sSql = sSql & " INNER JOIN WF24_SIWAKE_SIR AS SW ON "
-            sSql = sSql & "  (SH.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' AND "
+            sSql = sSql & "  (SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' AND "
             sSql = sSql & "   SH.DATA_NO = SW.DATA_NO AND "
             ' MNT_YMD is part of the join. A header whose MNT_YMD no longer equals the one
             ' copied into the work table is not updated.
@@ -126,13 +126,13 @@ Partial Module JournalWorkModule
             ' Only purchases at _1_KESN are marked here. Rows still at _0_MI_KESN are handled
             ' by Update_D31_SIR_HD_All_Off.
             sSql = sSql & " SW.KEIJO_FL = " & EN_KEIJO_FL._1_KESN & " AND "
-            sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' "
-            nRtn = AppGlobals.gcnnMain.RunSql(sSql, 0)
-            If nRtn = CommonDefinitions.Com01Err.LockErr Then
+            sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
+            nRtn = FK01.gcnnMain.RunSql(sSql, 0)
+            If nRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                         & vbNewLine & "(仕入データヘッダ)"
                 Exit Function
-            ElseIf nRtn <> CommonDefinitions.Com01Err.Normal Then
+            ElseIf nRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入データヘッダの更新に失敗しました。"
                 Exit Function
             End If
@@ -159,7 +159,7 @@ Partial Module JournalWorkModule
     '　機　能：買掛の「仕訳済フラグ」を更新する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Private Function Update_DR31_SIR_HD_LOG_All(ByRef PI_frmSyori As ProgressForm _
+    Private Function Update_DR31_SIR_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByRef PO_ErrMsg As String) As Integer
 
         Update_DR31_SIR_HD_LOG_All = -255
@@ -169,7 +169,7 @@ Partial Module JournalWorkModule
             '---------------------------------------------------------------------------
             'データベースの更新　DRの方
             '---------------------------------------------------------------------------
-            Dim nRtn As CommonDefinitions.Com01Err
+            Dim nRtn As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = ""
@@ -180,20 +180,20 @@ Partial Module JournalWorkModule
             sSql = sSql & "FROM "
             sSql = sSql & " DR31_SIR_HD_LOG AS SHL "
             sSql = sSql & " INNER JOIN WF24_SIWAKE_SIR AS SW ON "
-            sSql = sSql & "  (SHL.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' AND "
+            sSql = sSql & "  (SHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' AND "
             ' Joined on DATA_NO alone, as in the receipt log, so every log row with that data
             ' number is updated.
             sSql = sSql & "   SHL.DATA_NO = SW.DATA_NO) "
             sSql = sSql & "WHERE "
             sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
             sSql = sSql & " SW.KEIJO_FL = " & EN_KEIJO_FL._1_KESN & " AND " '確定された仕入のみ
-            sSql = sSql & " SHL.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' "
-            nRtn = AppGlobals.gcnnMain.RunSql(sSql, 0)
-            If nRtn = CommonDefinitions.Com01Err.LockErr Then
+            sSql = sSql & " SHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
+            nRtn = FK01.gcnnMain.RunSql(sSql, 0)
+            If nRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                         & vbNewLine & "(仕入履歴データヘッダ)"
                 Exit Function
-            ElseIf nRtn <> CommonDefinitions.Com01Err.Normal Then
+            ElseIf nRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入履歴データヘッダの更新に失敗しました。"
                 Exit Function
             End If
@@ -220,7 +220,7 @@ Partial Module JournalWorkModule
     '　機　能：買掛の「仕訳済フラグ」を更新する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Private Function Update_D31_SIR_HD_All_Off(ByRef PI_frmSyori As ProgressForm _
+    Private Function Update_D31_SIR_HD_All_Off(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByRef PO_ErrMsg As String) As Integer
 
         Update_D31_SIR_HD_All_Off = -255
@@ -230,7 +230,7 @@ Partial Module JournalWorkModule
             '---------------------------------------------------------------------------
             'データベースの更新　統合INの方
             '---------------------------------------------------------------------------
-            Dim nRtn As CommonDefinitions.Com01Err
+            Dim nRtn As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = ""
@@ -244,20 +244,20 @@ Partial Module JournalWorkModule
             sSql = sSql & "FROM "
             sSql = sSql & " D31_SIR_HD AS SH "
             sSql = sSql & " INNER JOIN WF24_SIWAKE_SIR AS SW ON "
-            sSql = sSql & "  (SH.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' AND "
+            sSql = sSql & "  (SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' AND "
             sSql = sSql & "   SH.DATA_NO = SW.DATA_NO AND "
             sSql = sSql & "   SH.MNT_YMD = SW.MNT_YMD) "
             sSql = sSql & "WHERE"
             sSql = sSql & " SW.DATA_KBN = " & EN_DATA_KBN._0_SIR & " AND "
             sSql = sSql & " SW.TENSO_FL = " & EN_TENSO_FL._2_JIKKOU_ZUMI & " AND "
             sSql = sSql & " SW.KEIJO_FL = " & EN_KEIJO_FL._0_MI_KESN & " AND "
-            sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' "
-            nRtn = AppGlobals.gcnnMain.RunSql(sSql, 0)
-            If nRtn = CommonDefinitions.Com01Err.LockErr Then
+            sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
+            nRtn = FK01.gcnnMain.RunSql(sSql, 0)
+            If nRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                         & vbNewLine & "(仕入データヘッダ)"
                 Exit Function
-            ElseIf nRtn <> CommonDefinitions.Com01Err.Normal Then
+            ElseIf nRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入データヘッダの更新に失敗しました。"
                 Exit Function
             End If
@@ -287,7 +287,7 @@ Partial Module JournalWorkModule
     '　機　能：支払の「仕訳済フラグ」を更新する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Private Function Update_D81_SHA_HD_All(ByRef PI_frmSyori As ProgressForm _
+    Private Function Update_D81_SHA_HD_All(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByRef PO_ErrMsg As String) As Integer
 
         Update_D81_SHA_HD_All = -255
@@ -297,7 +297,7 @@ Partial Module JournalWorkModule
             '---------------------------------------------------------------------------
             'データベースの更新　統合INの方
             '---------------------------------------------------------------------------
-            Dim nRtn As CommonDefinitions.Com01Err
+            Dim nRtn As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = ""
@@ -308,19 +308,19 @@ Partial Module JournalWorkModule
             sSql = sSql & "FROM "
             sSql = sSql & " D81_SHA_HD AS SH "
             sSql = sSql & " INNER JOIN WF24_SIWAKE_SHA AS SW ON "
-            sSql = sSql & "  (SH.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' AND "
+            sSql = sSql & "  (SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' AND "
             sSql = sSql & "   SH.DATA_NO = SW.DATA_NO AND "
             sSql = sSql & "   SH.MNT_YMD = SW.MNT_YMD) "
             sSql = sSql & "WHERE"
             sSql = sSql & " SW.DATA_KBN = " & EN_DATA_KBN._0_SIR & " AND "
             sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
-            sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' "
-            nRtn = AppGlobals.gcnnMain.RunSql(sSql, 0)
-            If nRtn = CommonDefinitions.Com01Err.LockErr Then
+            sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
+            nRtn = FK01.gcnnMain.RunSql(sSql, 0)
+            If nRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                         & vbNewLine & "(支払データヘッダ)"
                 Exit Function
-            ElseIf nRtn <> CommonDefinitions.Com01Err.Normal Then
+            ElseIf nRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "支払データヘッダの更新に失敗しました。"
                 Exit Function
             End If
@@ -347,7 +347,7 @@ Partial Module JournalWorkModule
     '　機　能：支払の「仕訳済フラグ」を更新する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Private Function Update_DR81_SHA_HD_LOG_All(ByRef PI_frmSyori As ProgressForm _
+    Private Function Update_DR81_SHA_HD_LOG_All(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByRef PO_ErrMsg As String) As Integer
 
         Update_DR81_SHA_HD_LOG_All = -255
@@ -357,7 +357,7 @@ Partial Module JournalWorkModule
             '---------------------------------------------------------------------------
             'データベースの更新　DRの方
             '---------------------------------------------------------------------------
-            Dim nRtn As CommonDefinitions.Com01Err
+            Dim nRtn As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = ""
@@ -368,18 +368,18 @@ Partial Module JournalWorkModule
             sSql = sSql & "FROM "
             sSql = sSql & " DR81_SHA_HD_LOG AS SHL "
             sSql = sSql & " INNER JOIN WF24_SIWAKE_SHA AS SW ON "
-            sSql = sSql & "  (SHL.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' AND "
+            sSql = sSql & "  (SHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' AND "
             ' Joined on DATA_NO alone, so every log row with that data number is updated.
             sSql = sSql & "   SHL.DATA_NO = SW.DATA_NO) "
             sSql = sSql & "WHERE "
             sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
-            sSql = sSql & " SHL.KAISYA_CD = '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "' "
-            nRtn = AppGlobals.gcnnMain.RunSql(sSql, 0)
-            If nRtn = CommonDefinitions.Com01Err.LockErr Then
+            sSql = sSql & " SHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
+            nRtn = FK01.gcnnMain.RunSql(sSql, 0)
+            If nRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" _
                         & vbNewLine & "(支払履歴データヘッダ)"
                 Exit Function
-            ElseIf nRtn <> CommonDefinitions.Com01Err.Normal Then
+            ElseIf nRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "支払履歴データヘッダの更新に失敗しました。"
                 Exit Function
             End If
@@ -409,7 +409,7 @@ Partial Module JournalWorkModule
     '　機　能：仕訳データ更新履歴テーブルにレコードを追加する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Public Function Insert_C33_KOUSIN(ByRef PI_frmSyori As ProgressForm _
+    Public Function Insert_C33_KOUSIN(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByVal PI_UpdateYmd As String _
             , ByRef PO_ErrMsg As String) As Integer
 
@@ -417,7 +417,7 @@ Partial Module JournalWorkModule
         Try
             PO_ErrMsg = ""
 
-            Dim nRtn As CommonDefinitions.Com01Err
+            Dim nRtn As Com01Def.Com01Err
             Dim sSql As String = ""
 
             sSql = ""
@@ -441,7 +441,7 @@ Partial Module JournalWorkModule
             sSql = sSql & " TEKIYOU_SIR, "
             sSql = sSql & " TEKIYOU_SHA "
             sSql = sSql & ") VALUES ("
-            sSql = sSql & " '" & QuoteSqlText(AppGlobals.gstrKaiCd) & "', "
+            sSql = sSql & " '" & QuoteSqlText(FK01.gstrKaiCd) & "', "
             sSql = sSql & " '" & QuoteSqlText(PI_UpdateYmd) & "', "
             ' Enum values joined with & become their numeric value, so these columns hold
             ' codes, not names.
@@ -454,7 +454,7 @@ Partial Module JournalWorkModule
                 sSql = sSql & " '" & QuoteSqlText(VoucherDateFrom) & "', "
                 sSql = sSql & " '" & QuoteSqlText(VoucherDateTo) & "', "
             Else
-                sSql = sSql & " '" & QuoteSqlText(DateConverter.Com06_DDto99(VoucherDateFrom)) & "', "
+                sSql = sSql & " '" & QuoteSqlText(Com06.Com06_DDto99(VoucherDateFrom)) & "', "
                 sSql = sSql & " '', "
             End If
             sSql = sSql & " " & g_nUriTenkiKbn & ", "
@@ -473,25 +473,25 @@ Partial Module JournalWorkModule
             sSql = sSql & " " & PayableRemark & " "
             sSql = sSql & ") "
 
-            nRtn = AppGlobals.gcnnMain.RunSql(sSql, 0)
+            nRtn = FK01.gcnnMain.RunSql(sSql, 0)
             ' A duplicate key is reported apart from a lock and names the company code and
             ' PI_UpdateYmd, so the user can see which run collided.
-            If nRtn = CommonDefinitions.Com01Err.PrKeyErr Then
+            If nRtn = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" _
                         & vbNewLine & "(仕訳作成更新履歴" & _
-                        "　会社コード[" & AppGlobals.gstrKaiCd & "]" & _
+                        "　会社コード[" & FK01.gstrKaiCd & "]" & _
                         "　処理日時[" & PI_UpdateYmd & "])"
                 Exit Function
-            ElseIf nRtn = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf nRtn = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" _
                         & vbNewLine & "(仕訳作成更新履歴" & _
-                        "　会社コード[" & AppGlobals.gstrKaiCd & "]" & _
+                        "　会社コード[" & FK01.gstrKaiCd & "]" & _
                         "　処理日時[" & PI_UpdateYmd & "])"
                 Exit Function
-            ElseIf nRtn <> CommonDefinitions.Com01Err.Normal Then
+            ElseIf nRtn <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕訳作成更新履歴の追加に失敗しました。" _
                         & vbNewLine & "(仕訳作成更新履歴" & _
-                        "　会社コード[" & AppGlobals.gstrKaiCd & "]" & _
+                        "　会社コード[" & FK01.gstrKaiCd & "]" & _
                         "　処理日時[" & PI_UpdateYmd & "])"
                 Exit Function
             End If
@@ -523,7 +523,7 @@ Partial Module JournalWorkModule
     '　機　能：仕訳データ、追加ファイルを出力する
     '　返り値：0 = 正常終了、0<>異常終了
     '-------------------------------------------------------------------------------
-    Private Function MakeSiwakeTxt(ByRef PI_frmSyori As ProgressForm _
+    Private Function MakeSiwakeTxt(ByRef PI_frmSyori As FRM_COM09_001 _
             , ByVal PI_SyoriTime As String _
             , ByRef PO_ErrMsg As String) As Integer
 

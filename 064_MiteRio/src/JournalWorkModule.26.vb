@@ -96,7 +96,7 @@ Partial Module JournalWorkModule
         Dim TEKI_NM1 As String
         Dim TEKI_NM2 As String
         Dim TORISK_CD As String
-        Dim TAX_PROC_FL As AppDefinitions.genmTaxProcFl
+        Dim TAX_PROC_FL As FKDef.genmTaxProcFl
         Dim TORISK_DAIJIN_HJO As String
         Dim BUKA_DAIJIN_BMN As String
     End Structure

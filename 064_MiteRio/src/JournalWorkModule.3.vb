@@ -8,9 +8,9 @@ Partial Module JournalWorkModule
 
     '支払仕訳ワーク作成(黒)
     'Return値 0:成功  0以外:エラー
-    Private Function MakeWkData_Sha(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeWkData_Sha(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String) As Integer
         MakeWkData_Sha = -255
-        Dim typCom01Err As CommonDefinitions.Com01Err
+        Dim typCom01Err As Com01Def.Com01Err
         Dim DS_WK As DataSet = Nothing
         Dim DS_LogData As DataSet = Nothing
         Dim sSql As String
@@ -51,11 +51,11 @@ Partial Module JournalWorkModule
 
                 '読込結果をバインド
                 DS_WK = New DataSet
-                typCom01Err = AppGlobals.gcnnMain.ExecuteAdapter(sSql, DS_WK, "")
+                typCom01Err = FK01.gcnnMain.ExecuteAdapter(sSql, DS_WK, "")
                 Select Case typCom01Err
                     ' Inv is accepted as well as Ok because no matching rows just means there is
                     ' nothing to reverse. The loop then runs zero times.
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "大臣仕訳ワーク(支払)の読み込みに失敗しました。"
                         GoTo EXIT_FUNCTION
@@ -109,9 +109,9 @@ Partial Module JournalWorkModule
 
                 '読込結果をバインド
                 DS_LogData = New DataSet
-                typCom01Err = AppGlobals.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
+                typCom01Err = FK01.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
                 Select Case typCom01Err
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = "支払履歴データヘッダの読み込みに失敗しました。"
                         GoTo EXIT_FUNCTION
@@ -180,7 +180,7 @@ EXIT_FUNCTION:
         ' Return values: 0 means PO_MntYmd holds the latest posted history time, 15 means no
         ' history row exists, and -255 means a read error or exception.
         Seek_DR11_URI_HD_LOG = -255
-        Dim typCom01Err As CommonDefinitions.Com01Err
+        Dim typCom01Err As Com01Def.Com01Err
         Dim DS_LogData As DataSet = Nothing
         Dim sSql As String
         Dim dYMDHMSFFF As DateTime
@@ -210,13 +210,13 @@ EXIT_FUNCTION:
 
             '読込結果をバインド
             DS_LogData = New DataSet
-            typCom01Err = AppGlobals.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
+            typCom01Err = FK01.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
             Select Case typCom01Err
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞ存在
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞなし
                     Seek_DR11_URI_HD_LOG = 15
@@ -257,7 +257,7 @@ EXIT_FUNCTION:
     'Return値   0:データあり    0以外:データなし・エラー
     Private Function Seek_DR71_NYUKN_HD_LOG(ByVal PI_DataNo As Integer, ByRef PO_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
         Seek_DR71_NYUKN_HD_LOG = -255
-        Dim typCom01Err As CommonDefinitions.Com01Err
+        Dim typCom01Err As Com01Def.Com01Err
         Dim DS_LogData As DataSet = Nothing
         Dim sSql As String
         Dim dYMDHMSFFF As DateTime
@@ -283,13 +283,13 @@ EXIT_FUNCTION:
 
             '読込結果をバインド
             DS_LogData = New DataSet
-            typCom01Err = AppGlobals.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
+            typCom01Err = FK01.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
             Select Case typCom01Err
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞ存在
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞなし
                     Seek_DR71_NYUKN_HD_LOG = 15
@@ -328,7 +328,7 @@ EXIT_FUNCTION:
     'Return値   0:データあり    0以外:データなし・エラー
     Private Function Seek_DR31_SIR_HD_LOG(ByVal PI_DataNo As Integer, ByRef PO_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
         Seek_DR31_SIR_HD_LOG = -255
-        Dim typCom01Err As CommonDefinitions.Com01Err
+        Dim typCom01Err As Com01Def.Com01Err
         Dim DS_LogData As DataSet = Nothing
         Dim sSql As String
         Dim dYMDHMSFFF As DateTime
@@ -355,13 +355,13 @@ EXIT_FUNCTION:
 
             '読込結果をバインド
             DS_LogData = New DataSet
-            typCom01Err = AppGlobals.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
+            typCom01Err = FK01.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
             Select Case typCom01Err
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞ存在
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞなし
                     Seek_DR31_SIR_HD_LOG = 15
@@ -400,7 +400,7 @@ EXIT_FUNCTION:
     'Return値   0:データあり    0以外:データなし・エラー
     Private Function Seek_DR81_SHA_HD_LOG(ByVal PI_DataNo As Integer, ByRef PO_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
         Seek_DR81_SHA_HD_LOG = -255
-        Dim typCom01Err As CommonDefinitions.Com01Err
+        Dim typCom01Err As Com01Def.Com01Err
         Dim DS_LogData As DataSet = Nothing
         Dim sSql As String
         Dim dYMDHMSFFF As DateTime
@@ -426,13 +426,13 @@ EXIT_FUNCTION:
 
             '読込結果をバインド
             DS_LogData = New DataSet
-            typCom01Err = AppGlobals.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
+            typCom01Err = FK01.gcnnMain.ExecuteAdapter(sSql, DS_LogData, "")
             Select Case typCom01Err
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞ存在
 
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     ' --------------------------------
                     ' ﾚｺｰﾄﾞなし
                     Seek_DR81_SHA_HD_LOG = 15
@@ -475,7 +475,7 @@ EXIT_FUNCTION:
         Try
             PO_ErrMsg = ""
 
-            Dim typCom01Err As CommonDefinitions.Com01Err
+            Dim typCom01Err As Com01Def.Com01Err
             Dim sSql As String = ""
             ' A single INSERT ... SELECT copies every matching sales line at once. A failure on
             ' any row leaves the whole statement reported as an error.
@@ -656,19 +656,19 @@ EXIT_FUNCTION:
 
             ' PrKeyErr means rows with the same key already exist in WF24_SIWAKE_URI, written by
             ' this or another terminal. Nothing from this run is counted as inserted.
-            typCom01Err = AppGlobals.gcnnMain.RunSql(sSql, 0)
+            typCom01Err = FK01.gcnnMain.RunSql(sSql, 0)
             Select Case typCom01Err
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                                 "(大臣仕訳ワーク(売上))"
                     GoTo EXIT_FUNCTION
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(大臣仕訳ワーク(売上))"
                     GoTo EXIT_FUNCTION
-                Case CommonDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '成功
                 Case Else
                     PO_ErrMsg = "大臣仕訳ワーク(売上)の追加に失敗しました。"

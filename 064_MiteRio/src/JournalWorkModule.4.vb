@@ -30,7 +30,7 @@ Partial Module JournalWorkModule
         Dim RtnCd As Integer = -255
         Try
             PO_ErrMsg = ""
-            Dim Com01Err As CommonDefinitions.Com01Err
+            Dim Com01Err As Com01Def.Com01Err
             '----仕訳ワーク(売上)へINSERT(赤)----
             Dim SqlCmd As String = ""
             '追加カラム
@@ -163,13 +163,13 @@ Partial Module JournalWorkModule
             Select Case Com01Err
                 Case 0
                     '切り分けOK
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '切り分けOK
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & _
                                 vbCrLf & "(大臣仕訳ワーク(売上))"
                     ' GoTo SubEnd skips RtnCd = 0, so every failure case returns the initial -255.
                     GoTo SubEnd
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '切り分けOK
                     '入力制御中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & _
@@ -204,7 +204,7 @@ SubEnd:
         Dim RtnCd As Integer = -255
         Try
             PO_ErrMsg = ""
-            Dim Com01Err As CommonDefinitions.Com01Err
+            Dim Com01Err As Com01Def.Com01Err
             '----仕訳ワーク(入金)へINSERT(黒)----
             Dim SqlCmd As String = ""
             '追加カラム
@@ -348,14 +348,14 @@ SubEnd:
             Select Case Com01Err
                 Case 0
                     '切り分けOK
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '切り分けOK
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & _
                                 vbCrLf & "(大臣仕訳ワーク(入金))"
                     ' Leaving through SubEnd bypasses RtnCd = 0, so the caller sees -255 with the
                     ' message set here.
                     GoTo SubEnd
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '切り分けOK
                     '入力制御中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & _
@@ -392,7 +392,7 @@ SubEnd:
         Dim RtnCd As Integer = -255
         Try
             PO_ErrMsg = ""
-            Dim Com01Err As CommonDefinitions.Com01Err
+            Dim Com01Err As Com01Def.Com01Err
             '----仕訳ワーク(入金)へINSERT(赤)----
             Dim SqlCmd As String = ""
             '追加カラム
@@ -507,13 +507,13 @@ SubEnd:
             Select Case Com01Err
                 Case 0
                     '切り分けOK
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '切り分けOK
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & _
                                 vbCrLf & "(大臣仕訳ワーク(入金))"
                     ' Jumping to SubEnd leaves RtnCd at -255.
                     GoTo SubEnd
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '切り分けOK
                     '入力制御中
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & _

@@ -12,7 +12,7 @@ Partial Module JournalWorkModule
 
         Dim strInsert As String
 
-        Dim ErrStatus As CommonDefinitions.Com01Err
+        Dim ErrStatus As Com01Def.Com01Err
 
         Insert_WF24_SIWAKE_SIR_Kuro = -255
 
@@ -160,23 +160,23 @@ Partial Module JournalWorkModule
             ' untransferred booked slips.
             If g_nOutKbn = genmOutKbn.Sumi Then
                 '済のみ
-                strInsert = strInsert & " SH.TENSO_FL = " & CInt(AppDefinitions.enmTensoFl.Tenso) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(AppDefinitions.enmKeijoFl.Keijo) & " AND "
-            ElseIf AppGlobals.gunyAKAKUROTENKI_KBN = AppDefinitions.genmAkakuroTenkiKbn.Ari Then
+                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Keijo) & " AND "
+            ElseIf FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '赤黒転記ありの場合
                 strInsert = strInsert & " ("
                 strInsert = strInsert & " ("
-                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(AppDefinitions.enmTensoFl.Tenso) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(AppDefinitions.enmKeijoFl.Keijo) & " "
+                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Keijo) & " "
                 strInsert = strInsert & " ) OR ( "
-                strInsert = strInsert & " SH.TENSO_FL = " & CInt(AppDefinitions.enmTensoFl.Mi_Tenso_Sakujo) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(AppDefinitions.enmKeijoFl.Mi_Keijo) & " "
+                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.enmTensoFl.Mi_Tenso_Sakujo) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Mi_Keijo) & " "
                 strInsert = strInsert & " )"
                 strInsert = strInsert & " ) AND "
             Else
                 '赤黒転記なしの場合
-                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(AppDefinitions.enmTensoFl.Tenso) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(AppDefinitions.enmKeijoFl.Keijo) & " AND "
+                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Keijo) & " AND "
             End If
             ' A blank bound is left out, so with both bounds blank the range is open at both ends.
             ' In closing-date mode only VoucherDateFrom is used, converted by Com06_DDto99, and
@@ -208,11 +208,11 @@ Partial Module JournalWorkModule
             ' The first matching Case wins, so the key and lock cases must stay ahead of the
             ' catch-all nonzero case. Every failure path leaves the return value at -255.
             Select Case ErrStatus
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine & "(大臣仕訳ワーク(仕入))"
                     GoTo Insert_WF24_SIWAKE_SIR_Exit
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine & "(大臣仕訳ワーク(仕入))"
                     GoTo Insert_WF24_SIWAKE_SIR_Exit
                 Case Is <> 0
@@ -243,7 +243,7 @@ Insert_WF24_SIWAKE_SIR_Exit:
 
         Dim strInsert As String
 
-        Dim ErrStatus As CommonDefinitions.Com01Err
+        Dim ErrStatus As Com01Def.Com01Err
 
         Insert_WF24_SIWAKE_SIR_Aka = -255
 
@@ -310,7 +310,7 @@ Insert_WF24_SIWAKE_SIR_Exit:
             ' time instead of the snapshot time. If PI_MntYmd_Del is omitted, an empty string is
             ' written as MNT_YMD. Other kinds copy status, log class and time from the snapshot.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                strInsert = strInsert & " " & CInt(AppDefinitions.enmTensoFl.Mi_Tenso_Sakujo) & " AS TENSO_FL, "            '23.転送区分（転送未済(削除)にする）
+                strInsert = strInsert & " " & CInt(FKDef.enmTensoFl.Mi_Tenso_Sakujo) & " AS TENSO_FL, "            '23.転送区分（転送未済(削除)にする）
                 strInsert = strInsert & " " & CInt(enmDataKbn.Rireki_Del) & " AS LOG_FL, "                                    '1-4.ログ分類
                 strInsert = strInsert & " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "                                     '（削除日時）
             Else
@@ -392,11 +392,11 @@ Insert_WF24_SIWAKE_SIR_Exit:
             '登録実行
             ErrStatus = gcnnMain.RunSql(strInsert, 0)
             Select Case ErrStatus
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine & "(大臣仕訳ワーク(仕入))"
                     GoTo Insert_WF24_SIWAKE_SIR_Aka_Exit
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine & "(大臣仕訳ワーク(仕入))"
                     GoTo Insert_WF24_SIWAKE_SIR_Aka_Exit
                 Case Is <> 0
@@ -424,7 +424,7 @@ Insert_WF24_SIWAKE_SIR_Aka_Exit:
 
         Dim strInsert As String
 
-        Dim ErrStatus As CommonDefinitions.Com01Err
+        Dim ErrStatus As Com01Def.Com01Err
 
         Insert_WF24_SIWAKE_SHA_Kuro = -255
 
@@ -535,9 +535,9 @@ Insert_WF24_SIWAKE_SIR_Aka_Exit:
             ' transferred.
             If g_nOutKbn = genmOutKbn.Sumi Then
                 '済のみ
-                strInsert = strInsert & " SH.TENSO_FL = " & CInt(AppDefinitions.enmTensoFl.Tenso) & " AND "
+                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
             Else
-                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(AppDefinitions.enmTensoFl.Tenso) & " AND "
+                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
             End If
             If g_nSyutuKjn = genmSyutuKjn.DenYmdFrTo Then
                 If VoucherDateFrom.Trim() <> "" Then
@@ -559,11 +559,11 @@ Insert_WF24_SIWAKE_SIR_Aka_Exit:
             '登録実行
             ErrStatus = gcnnMain.RunSql(strInsert, 0)
             Select Case ErrStatus
-                Case CommonDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine & "(大臣仕訳ワーク(支払))"
                     GoTo Insert_WF24_SIWAKE_SHA_Exit
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine & "(大臣仕訳ワーク(支払))"
                     GoTo Insert_WF24_SIWAKE_SHA_Exit
                 Case Is <> 0

@@ -164,13 +164,13 @@ Partial Module JournalWorkModule
 
             ' A duplicate key means a row with the same key is already in the work table, whether
             ' from this terminal or another.
-            If RtnSts = CommonDefinitions.Com01Err.PrKeyErr Then
+            If RtnSts = Com01Def.Com01Err.PrKeyErr Then
                 '主キー重複エラー
                 PO_ErrMsg = _
                             "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & _
                             "(大臣仕訳ワーク(支払))"
                 GoTo ExitPath
-            ElseIf RtnSts = CommonDefinitions.Com01Err.LockErr Then
+            ElseIf RtnSts = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = _
                         "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                         "(大臣仕訳ワーク(支払))"
@@ -206,7 +206,7 @@ ExitPath:
     ''' <returns>0:正常 0以外:異常</returns>
     ''' <remarks></remarks>
     Private Function UpdateWkData_Uri( _
-                ByRef PI_frmSyori As ProgressForm, _
+                ByRef PI_frmSyori As FRM_COM09_001, _
                 ByRef PO_ErrMsg As String _
             ) As Integer
 

@@ -17,7 +17,7 @@ Partial Module JournalWorkModule
 	''機能詳細  :
 	''備考      :
 	''============================================================================
-	Private Function UpdateWkData_Sir(ByRef PI_frmSyori As ProgressForm, _
+	Private Function UpdateWkData_Sir(ByRef PI_frmSyori As FRM_COM09_001, _
 										ByRef PO_ErrMsg As String) As Integer
 
 		' Runs every correction in a fixed order and stops at the first call that returns
@@ -54,8 +54,8 @@ Partial Module JournalWorkModule
 				Case genmTenkiKbn.Denpyo, genmTenkiKbn.ToriskGrp
 					'''伝票単位転記 or 取引先集計転記の場合は以下補正を行う
 					'伝票外税(本体行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenSoto, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenSoto, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"ZEIOFF", "ZEI", "(ZEIOFF + ZEI)", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -63,7 +63,7 @@ Partial Module JournalWorkModule
 					End If
 					' This five-argument overload takes the codes read above, in the order Kake,
 					' Cash, Mae, in place of the four expressions.
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenSoto, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenSoto, _
 													strNyuryokuZeiKmk_Kake, _
 													strNyuryokuZeiKmk_Cash, _
 													strNyuryokuZeiKmk_Mae, _
@@ -77,8 +77,8 @@ Partial Module JournalWorkModule
 					End With
 
 					'伝票外税(消費税行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenSoto, _
-													AppDefinitions.genmZeidenFl.ZeiLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenSoto, _
+													FKDef.genmZeidenFl.ZeiLine, _
 													"ZEI", "ZEI", "ZEI", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -90,14 +90,14 @@ Partial Module JournalWorkModule
 					End With
 
 					'伝票明細外税(本体行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenMeisaiSoto, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenMeisaiSoto, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"ZEIOFF", "ZEI", "(ZEIOFF + ZEI)", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
 						GoTo UpdateWkData_Sir_Err
 					End If
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenMeisaiSoto, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenMeisaiSoto, _
 													strNyuryokuZeiKmk_Kake, _
 													strNyuryokuZeiKmk_Cash, _
 													strNyuryokuZeiKmk_Mae, _
@@ -111,8 +111,8 @@ Partial Module JournalWorkModule
 					End With
 
 					'伝票内税(本体行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenUti, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenUti, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -124,16 +124,16 @@ Partial Module JournalWorkModule
 					End With
 
 					''消費税算出が行単位の場合
-					If AppGlobals.gunyZEI_SANSYUTU = AppDefinitions.genmZeiSansyutu.Gyou Then
+					If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
 						'請求外税(本体行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.NrmLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.NrmLine, _
 														"ZEIOFF", "ZEI", "(ZEIOFF + ZEI)", "0", _
 														PO_ErrMsg)
 						If intRtn <> 0 Then
 							GoTo UpdateWkData_Sir_Err
 						End If
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
 														strNyuryokuZeiKmk_Kake, _
 														strNyuryokuZeiKmk_Cash, _
 														strNyuryokuZeiKmk_Mae, _
@@ -148,8 +148,8 @@ Partial Module JournalWorkModule
 
 
 						'請求外税(消費税行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.ZeiLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.ZeiLine, _
 														"ZEI", "ZEI", "ZEI", "0", _
 														PO_ErrMsg)
 						If intRtn <> 0 Then
@@ -161,8 +161,8 @@ Partial Module JournalWorkModule
 						End With
 					Else
 						'請求外税(本体行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.NrmLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.NrmLine, _
 														"ZEIOFF", "0", "ZEIOFF", "0", _
 														PO_ErrMsg)
 						' When tax is not calculated per line, the invoice body line gets "0" for
@@ -176,8 +176,8 @@ Partial Module JournalWorkModule
 						End With
 
 						'請求外税(消費税行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.ZeiLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.ZeiLine, _
 														"IKKATUZEI", "IKKATUZEI", "IKKATUZEI", "0", _
 														PO_ErrMsg)
 						If intRtn <> 0 Then
@@ -190,8 +190,8 @@ Partial Module JournalWorkModule
 					End If
 
 					'非課税
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.Nasi, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.Nasi, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"ZEIOFF", "0", "ZEIOFF", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -207,8 +207,8 @@ Partial Module JournalWorkModule
 				Case genmTenkiKbn.DayGrp, genmTenkiKbn.Total
 					'''日付集計転記 or 合計転記の場合は以下補正を行う
 					'伝票外税(本体行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenSoto, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenSoto, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -220,8 +220,8 @@ Partial Module JournalWorkModule
 					End With
 
 					'伝票外税(消費税行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenSoto, _
-													AppDefinitions.genmZeidenFl.ZeiLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenSoto, _
+													FKDef.genmZeidenFl.ZeiLine, _
 													"ZEI", "ZEI", "ZEI", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -233,8 +233,8 @@ Partial Module JournalWorkModule
 					End With
 
 					'伝票明細外税(本体行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenMeisaiSoto, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenMeisaiSoto, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -246,8 +246,8 @@ Partial Module JournalWorkModule
 					End With
 
 					'伝票内税(本体行)
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.DenUti, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.DenUti, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -259,10 +259,10 @@ Partial Module JournalWorkModule
 					End With
 
 					''消費税算出が行単位の場合
-					If AppGlobals.gunyZEI_SANSYUTU = AppDefinitions.genmZeiSansyutu.Gyou Then
+					If FK01.gunyZEI_SANSYUTU = FKDef.genmZeiSansyutu.Gyou Then
 						'請求外税(本体行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.NrmLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.NrmLine, _
 														"(ZEIOFF + ZEI)", "ZEI", "(ZEIOFF + ZEI)", "0", _
 														PO_ErrMsg)
 						If intRtn <> 0 Then
@@ -274,8 +274,8 @@ Partial Module JournalWorkModule
 						End With
 
 						'請求外税(消費税行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.ZeiLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.ZeiLine, _
 														"ZEI", "ZEI", "ZEI", "0", _
 														PO_ErrMsg)
 						If intRtn <> 0 Then
@@ -287,8 +287,8 @@ Partial Module JournalWorkModule
 						End With
 					Else
 						'請求外税(本体行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.NrmLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.NrmLine, _
 														"ZEIOFF", "0", "ZEIOFF", "0", _
 														PO_ErrMsg)
 						If intRtn <> 0 Then
@@ -300,8 +300,8 @@ Partial Module JournalWorkModule
 						End With
 
 						'請求外税(消費税行)
-						intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.SeiqSoto, _
-														AppDefinitions.genmZeidenFl.ZeiLine, _
+						intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.SeiqSoto, _
+														FKDef.genmZeidenFl.ZeiLine, _
 														"IKKATUZEI", "IKKATUZEI", "IKKATUZEI", "0", _
 														PO_ErrMsg)
 						If intRtn <> 0 Then
@@ -314,8 +314,8 @@ Partial Module JournalWorkModule
 					End If
 
 					'非課税
-					intRtn = Update_WF24_SIWAKE_SIR(AppDefinitions.genmTaxProcFl.Nasi, _
-													AppDefinitions.genmZeidenFl.NrmLine, _
+					intRtn = Update_WF24_SIWAKE_SIR(FKDef.genmTaxProcFl.Nasi, _
+													FKDef.genmZeidenFl.NrmLine, _
 													"ZEIOFF", "0", "ZEIOFF", "0", _
 													PO_ErrMsg)
 					If intRtn <> 0 Then
@@ -376,7 +376,7 @@ UpdateWkData_Sir_Err:
 		' Reads the month-end unpaid account codes for one transfer type. Both come from KASI_KMK:
 		' slip code 110 fills PO_MiharaiKasiKmk and 114 fills PO_MiharaiKariKmk. Returns 0 only
 		' when both are non-blank, otherwise -255 with PO_ErrMsg set.
-		Dim errCom01 As CommonDefinitions.Com01Err		'ComDatabaseエラー定数
+		Dim errCom01 As Com01Def.Com01Err		'ComDatabaseエラー定数
 
 		Dim dtsGet As DataSet = Nothing
 		Dim drGet As DataRow
@@ -408,14 +408,14 @@ UpdateWkData_Sir_Err:
 			' quotes doubled so it stays one SQL literal.
 			strSQL.AppendLine(" C84.TENKI_KBN = " & PI_TenkiKbn & " AND ")
 			strSQL.AppendLine(" C84.DENKU_CD IN ('110', '114') AND ")
-			strSQL.AppendLine(" C84.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+			strSQL.AppendLine(" C84.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
 			dtsGet = New DataSet
-			errCom01 = AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, dtsGet)
+			errCom01 = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, dtsGet)
 			Select Case errCom01
 				' Inv is accepted the same as Ok. A result that yields no codes is still rejected
 				' by the blank check below.
-				Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+				Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
 					'抽出レコード数分処理
 					For i = 0 To (dtsGet.Tables(0).Rows.Count - 1) Step 1
 						drGet = dtsGet.Tables(0).Rows(i)
@@ -486,7 +486,7 @@ Read_C84_DAIJIN_MiharaiKmk_Err:
 
 		' Same pattern for the credit tax codes, all read from KASI_KMK: 961 fills Kake, 971 fills
 		' Cash and 981 fills Mae. All three must be non-blank for 0.
-		Dim errCom01 As CommonDefinitions.Com01Err		'ComDatabaseエラー定数
+		Dim errCom01 As Com01Def.Com01Err		'ComDatabaseエラー定数
 
 		Dim dtsGet As DataSet = Nothing
 		Dim drGet As DataRow
@@ -514,12 +514,12 @@ Read_C84_DAIJIN_MiharaiKmk_Err:
 			strSQL.AppendLine("WHERE ")
 			strSQL.AppendLine(" C84.TENKI_KBN = " & PI_TenkiKbn & " AND ")
 			strSQL.AppendLine(" C84.DENKU_CD IN ('961', '971', '981') AND ")
-			strSQL.AppendLine(" C84.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+			strSQL.AppendLine(" C84.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
 			dtsGet = New DataSet
-			errCom01 = AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, dtsGet)
+			errCom01 = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, dtsGet)
 			Select Case errCom01
-				Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+				Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
 					'抽出レコード数分処理
 					For i = 0 To (dtsGet.Tables(0).Rows.Count - 1) Step 1
 						drGet = dtsGet.Tables(0).Rows(i)
@@ -591,7 +591,7 @@ Read_C84_DAIJIN_KasiZeiKmk_Err:
 
 		' Debit counterpart of the credit read: 965, 975 and 985 are read from KARI_KMK into Kake,
 		' Cash and Mae.
-		Dim errCom01 As CommonDefinitions.Com01Err		'ComDatabaseエラー定数
+		Dim errCom01 As Com01Def.Com01Err		'ComDatabaseエラー定数
 
 		Dim dtsGet As DataSet = Nothing
 		Dim drGet As DataRow
@@ -620,12 +620,12 @@ Read_C84_DAIJIN_KasiZeiKmk_Err:
 			strSQL.AppendLine("WHERE ")
 			strSQL.AppendLine(" C84.TENKI_KBN = " & PI_TenkiKbn & " AND ")
 			strSQL.AppendLine(" C84.DENKU_CD IN ('965', '975', '985') AND ")
-			strSQL.AppendLine(" C84.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+			strSQL.AppendLine(" C84.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
 			dtsGet = New DataSet
-			errCom01 = AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, dtsGet)
+			errCom01 = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, dtsGet)
 			Select Case errCom01
-				Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+				Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
 					'抽出レコード数分処理
 					For i = 0 To (dtsGet.Tables(0).Rows.Count - 1) Step 1
 						drGet = dtsGet.Tables(0).Rows(i)
@@ -690,8 +690,8 @@ Read_C84_DAIJIN_KariZeiKmk_Err:
 	'''機能詳細  :
 	'''備考      :
 	'''============================================================================
-	Private Function Update_WF24_SIWAKE_URI(ByVal PI_TaxProcFl As AppDefinitions.genmTaxProcFl, _
-											ByVal PI_ZeidenFl As AppDefinitions.genmZeidenFl, _
+	Private Function Update_WF24_SIWAKE_URI(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
+											ByVal PI_ZeidenFl As FKDef.genmZeidenFl, _
 											ByVal PI_KariGak_Sql As String, _
 											ByVal PI_KariZei_Sql As String, _
 											ByVal PI_KasiGak_Sql As String, _
@@ -704,7 +704,7 @@ Read_C84_DAIJIN_KariZeiKmk_Err:
 		' ZEI)", "0", a row with ZEIOFF 1000 and ZEI 100 ends with KARI_GAK 1000, KARI_ZEI 100,
 		' KASI_GAK 1100, KASI_ZEI 0.
 		Dim strSQL As String
-		Dim errCom01 As CommonDefinitions.Com01Err		'検索結果用
+		Dim errCom01 As Com01Def.Com01Err		'検索結果用
 
 		Update_WF24_SIWAKE_URI = -255
 
@@ -724,11 +724,11 @@ Read_C84_DAIJIN_KariZeiKmk_Err:
 			strSQL &= " TAX_PROC_FL = " & PI_TaxProcFl & " AND "
 			strSQL &= " ZEIDEN_FL = " & PI_ZeidenFl & " "
 
-			errCom01 = AppGlobals.gcnnMain.RunSql(strSQL)
+			errCom01 = FK01.gcnnMain.RunSql(strSQL)
 			Select Case errCom01
-				Case CommonDefinitions.Com01Err.Ok
+				Case Com01Def.Com01Err.Ok
 				' A lock conflict is reported with its own message, apart from other failures.
-				Case CommonDefinitions.Com01Err.LockErr
+				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine & _
 								"(大臣仕訳ワーク(売上))"
 					GoTo Update_WF24_SIWAKE_URI_Err
@@ -771,7 +771,7 @@ Update_WF24_SIWAKE_URI_Err:
 	'''機能詳細  :
 	'''備考      :
 	'''============================================================================
-	Private Function Update_WF24_SIWAKE_URI(ByVal PI_TaxProcFl As AppDefinitions.genmTaxProcFl, _
+	Private Function Update_WF24_SIWAKE_URI(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl, _
 											ByVal PI_KasiZeiKmk_Kake As String, _
 											ByVal PI_KasiZeiKmk_Cash As String, _
 											ByVal PI_KasiZeiKmk_Mae As String, _
@@ -781,7 +781,7 @@ Update_WF24_SIWAKE_URI_Err:
 		' treatment. GENKAKE_FL chooses the code: Cash and Mae map to their own codes, and any
 		' other value gets the Kake code.
 		Dim strSQL As New System.Text.StringBuilder
-		Dim errCom01 As CommonDefinitions.Com01Err		'検索結果用
+		Dim errCom01 As Com01Def.Com01Err		'検索結果用
 
 		Update_WF24_SIWAKE_URI = -255
 
@@ -804,13 +804,13 @@ Update_WF24_SIWAKE_URI_Err:
 			strSQL.AppendLine(" KASI_ZEI_HJO_FL = 0 ")
 			strSQL.AppendLine("WHERE ")
 			strSQL.AppendLine(" TAX_PROC_FL = " & PI_TaxProcFl & " AND ")
-			strSQL.AppendLine(" ZEIDEN_FL = " & AppDefinitions.genmZeidenFl.NrmLine & " ")
+			strSQL.AppendLine(" ZEIDEN_FL = " & FKDef.genmZeidenFl.NrmLine & " ")
 
-			errCom01 = AppGlobals.gcnnMain.RunSql(strSQL.ToString)
+			errCom01 = FK01.gcnnMain.RunSql(strSQL.ToString)
 			Select Case errCom01
-				Case CommonDefinitions.Com01Err.Ok
+				Case Com01Def.Com01Err.Ok
 				' A lock conflict is reported with its own message, apart from other failures.
-				Case CommonDefinitions.Com01Err.LockErr
+				Case Com01Def.Com01Err.LockErr
 					PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine & _
 								"(大臣仕訳ワーク(売上))"
 					GoTo Update_WF24_SIWAKE_URI_Err

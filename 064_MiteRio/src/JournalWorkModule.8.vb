@@ -12,8 +12,8 @@ Partial Module JournalWorkModule
     ''' <param name="PI_ZeidenFl">伝票データフラグ</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常 0以外：異常</returns>
-    Private Function Update_WF24_SIWAKE_SIR(ByVal PI_TaxProcFl As AppDefinitions.genmTaxProcFl _
-                                           , ByVal PI_ZeidenFl As AppDefinitions.genmZeidenFl _
+    Private Function Update_WF24_SIWAKE_SIR(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl _
+                                           , ByVal PI_ZeidenFl As FKDef.genmZeidenFl _
                                            , ByVal PI_KariGak_Sql As String _
                                            , ByVal PI_KariZei_Sql As String _
                                            , ByVal PI_KasiGak_Sql As String _
@@ -44,10 +44,10 @@ Partial Module JournalWorkModule
             strSQL &= " ZEIDEN_FL = " & PI_ZeidenFl & " "
 
             Select Case gcnnMain.RunSql(strSQL, 0)
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(大臣仕訳ワーク(仕入))"
                     Exit Try
-                Case CommonDefinitions.Com01Err.OK
+                Case Com01Def.Com01Err.OK
                 Case Else
                     PO_ErrMsg = "大臣仕訳ワーク(仕入)の更新に失敗しました。"
                     Exit Try
@@ -69,7 +69,7 @@ Partial Module JournalWorkModule
     ''' <param name="PI_TaxProcFl">課税処理フラグ</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常 0以外：異常</returns>
-    Private Function Update_WF24_SIWAKE_SIR(ByVal PI_TaxProcFl As AppDefinitions.genmTaxProcFl _
+    Private Function Update_WF24_SIWAKE_SIR(ByVal PI_TaxProcFl As FKDef.genmTaxProcFl _
                                            , ByVal PI_KariZeiKmk_Kake As String _
                                            , ByVal PI_KariZeiKmk_Cash As String _
                                            , ByVal PI_KariZeiKmk_Mae As String _
@@ -77,7 +77,7 @@ Partial Module JournalWorkModule
 
         Update_WF24_SIWAKE_SIR = -255
 
-        Dim cl_com01 As CommonDefinitions.Com01Err
+        Dim cl_com01 As Com01Def.Com01Err
         Dim sb As New StringBuilder
 
         Try
@@ -106,9 +106,9 @@ Partial Module JournalWorkModule
 
             cl_com01 = gcnnMain.RunSql(sb.ToString, 0)
             Select Case cl_com01
-                Case CommonDefinitions.Com01Err.OK
+                Case Com01Def.Com01Err.OK
 
-                Case CommonDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
 
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(大臣仕訳ワーク(仕入))"
                     Exit Try
@@ -134,14 +134,14 @@ Partial Module JournalWorkModule
     ''' <param name="PI_IsAkaTenki">True:赤転処理 False:通常処理</param>
     ''' <param name="PO_ErrMsg">0以外:エラーメッセージ</param>
     ''' <returns>-100:処理中止 0:正常 0以外:エラー</returns>
-    Private Function ReadWkData_Uri_1_Denpyo(ByRef PI_frmSyori As ProgressForm _
+    Private Function ReadWkData_Uri_1_Denpyo(ByRef PI_frmSyori As FRM_COM09_001 _
                                             , ByVal PI_IsAkaTenki As Boolean _
                                             , ByRef PO_ErrMsg As String) As Integer
 
         ' -255 is returned on read failure or exception, 15 on Inv, -100 on cancel and 0 on
         ' success.
         ReadWkData_Uri_1_Denpyo = -255
-        Dim cl_Com01 As CommonDefinitions.Com01Err
+        Dim cl_Com01 As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim nIdx As Integer
@@ -228,7 +228,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " SW.KEIJO_FL = " & genmKeijoFl.Only & " AND "
             ' Tax slip rows are skipped for the Mae and Except tax processing types. Tax slip rows
             ' of other types are still read.
-            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & AppDefinitions.genmTaxProcFl.Mae & ", " & AppDefinitions.genmTaxProcFl.Except & ") AND SW.ZEIDEN_FL = " & AppDefinitions.genmZeidenFl.Zei & ") AND "
+            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.Mae & ", " & FKDef.genmTaxProcFl.Except & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Zei & ") AND "
             If PI_IsAkaTenki = True Then
                 strSQL = strSQL & " SW.DATA_KBN <> " & genmDataKbn.Normal & " "
             Else
@@ -285,8 +285,8 @@ Partial Module JournalWorkModule
             ds = New DataSet
             cl_Com01 = gcnnMain.ExecuteAdapter(strSQL, ds, "")
             Select Case cl_Com01
-                Case CommonDefinitions.Com01Err.OK
-                Case CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.OK
+                Case Com01Def.Com01Err.Inv
                     ' On Inv this returns 15 with PO_ErrMsg left empty. The Finally block still
                     ' runs.
                     Return 15
@@ -321,7 +321,7 @@ Partial Module JournalWorkModule
                     typPreGrpKey.TEKI_NM1 = CStr(dr("TEKI_NM1")).Trim
                     typPreGrpKey.TEKI_NM2 = CStr(dr("TEKI_NM2")).Trim
                     typPreGrpKey.TORISK_CD = CStr(dr("TOKSK_CD")).Trim
-                    typPreGrpKey.TAX_PROC_FL = CType(dr("TAX_PROC_FL"), AppDefinitions.genmTaxProcFl)
+                    typPreGrpKey.TAX_PROC_FL = CType(dr("TAX_PROC_FL"), FKDef.genmTaxProcFl)
                     typPreGrpKey.TORISK_DAIJIN_HJO = CStr(dr("M32_DAIJIN_HJO")).Trim
                     typPreGrpKey.BUKA_DAIJIN_BMN = CStr(dr("M28_DAIJIN_BMN")).Trim
                     nLoop = 0
@@ -392,7 +392,7 @@ Partial Module JournalWorkModule
                     .KASI_ZEIKBN = CStr(dr("DAIJIN_ZEIKBN"))
                     .KASI_GAK = CDec(dr("KASI_GAK"))
                     .KASI_ZEI = CDec(dr("KASI_ZEI"))
-                    .KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, typPreGrpKey.TAX_PROC_FL, CType(dr("ZEIDEN_FL"), AppDefinitions.genmZeidenFl), IsGyakuRec)
+                    .KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, typPreGrpKey.TAX_PROC_FL, CType(dr("ZEIDEN_FL"), FKDef.genmZeidenFl), IsGyakuRec)
                     .Summary = CStr(dr("C84_TEKIYOU")).Trim
                     If .Summary = "" Then
                         Select Case g_nUriTekiyou

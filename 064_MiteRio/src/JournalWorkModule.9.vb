@@ -9,13 +9,13 @@ Partial Module JournalWorkModule
     ''' are enabled. Returns 0 on success, 15 on an Inv read error (with no message), -100 on
     ''' cancel, and -255 otherwise.
     ''' </summary>
-    Private Function ReadWkData_Uri_2_DayGrp(ByRef PI_frmSyori As ProgressForm, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadWkData_Uri_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         ' Any early exit, including the Catch block, reports failure unless the success line at
         ' the end is reached.
         ReadWkData_Uri_2_DayGrp = -255
 
-        Dim nErr As CommonDefinitions.Com01Err
+        Dim nErr As Com01Def.Com01Err
         Dim strSQL As String
 
         Dim ds As DataSet = Nothing
@@ -42,7 +42,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & "SELECT "
             strSQL = strSQL & " SW.DEN_YMD, "
 
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_DAIJIN_BMN, "
             Else
                 ' A constant blank department keeps the column present for the outer query and the
@@ -106,7 +106,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " INNER JOIN C84_DAIJIN AS DSM ON "
             strSQL = strSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Doubling quotes keeps the company code inside the SQL string literal.
-            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' AND "
+            strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             strSQL = strSQL & "   DSM.TENKI_KBN = " & 2 & ") "
 
             strSQL = strSQL & "WHERE "
@@ -123,7 +123,7 @@ Partial Module JournalWorkModule
             strSQL = strSQL & "GROUP BY "
             strSQL = strSQL & " SW.DEN_YMD, "
 
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_DAIJIN_BMN, "
             End If
 
@@ -166,16 +166,16 @@ Partial Module JournalWorkModule
             ' department) must lead the sort. Otherwise one date could receive several voucher
             ' numbers.
             strSQL = strSQL & "ORDER BY "
-            If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " WK.DEN_YMD, WK.M28_DAIJIN_BMN, WK.KARI_KMK, WK.DENKU_CD "
             Else
                 strSQL = strSQL & " WK.DEN_YMD, WK.KARI_KMK, WK.DENKU_CD "
             End If
 
             ds = New DataSet
-            nErr = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            nErr = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
             If CInt(nErr) <> 0 Then
-                If nErr = CommonDefinitions.Com01Err.Inv Then
+                If nErr = Com01Def.Com01Err.Inv Then
                     ReadWkData_Uri_2_DayGrp = 15
                     Exit Function
                 Else
@@ -260,7 +260,7 @@ Partial Module JournalWorkModule
 
                     End If
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
 
                         'メインの[借方部門]を使用する?
                         If CInt(drRow.Item("C84_KARI_BMN_FL")) = 1 Then
@@ -304,7 +304,7 @@ Partial Module JournalWorkModule
 
                     End If
 
-                    If AppGlobals.gunySIWAKE_BMN = AppDefinitions.genmSiwakeBmn.Ari Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
 
                         'メインの[貸方部門]を使用する?
                         If CInt(drRow.Item("C84_KASI_BMN_FL")) = 1 Then
@@ -326,13 +326,13 @@ Partial Module JournalWorkModule
                     .KASI_GAK = CDec(drRow.Item("KASI_GAK"))
                     .KASI_ZEI = CDec(drRow.Item("KASI_ZEI"))
                     ' TAX_PROC_FL is always -1 for groups built here.
-                    .KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, typGrpKeyPre.TAX_PROC_FL, CType(CInt(drRow.Item("ZEIDEN_FL")), AppDefinitions.genmZeidenFl), IsGyakusiwake)
+                    .KASI_ZEI_FL = GetKasiZeiFl(g_nUriTenkiKbn, typGrpKeyPre.TAX_PROC_FL, CType(CInt(drRow.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), IsGyakusiwake)
 
                     .Summary = CStr(drRow.Item("C84_TEKIYOU")).Trim
                     ' An empty master summary falls back to the slash-formatted voucher date, a
                     ' space, and the trimmed DENKU_RM.
                     If .Summary = "" Then
-                        .Summary = DateConverter.ToYMDFormat(typGrpKeyPre.VoucherDate, DateConverter.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(drRow.Item("DENKU_RM")).Trim
+                        .Summary = Com06.ToYMDFormat(typGrpKeyPre.VoucherDate, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(drRow.Item("DENKU_RM")).Trim
                     End If
 
                     .FUSEN = CInt(drRow.Item("C84_FUSEN"))

@@ -149,7 +149,7 @@ Partial Module JournalWorkModule
         ' still True, so every early exit and every exception undoes all database work done in
         ' this run.
         Dim bTRANSACTION_START As Boolean = False
-        Dim frmC As ProgressForm = Nothing
+        Dim frmC As FRM_COM09_001 = Nothing
 
         Dim nRet As Integer
         Dim strDAIJIN_YosanKmkCode_KARI As String = ""
@@ -169,7 +169,7 @@ Partial Module JournalWorkModule
             ReDim g_SiwakeByKessan(0)
 
             '進捗フォーム
-            frmC = New ProgressForm(PI_OwnerForm, True _
+            frmC = New FRM_COM09_001(PI_OwnerForm, True _
                         , New String() {C_NOTICE_MAKE_WK _
                                         , C_NOTICE_SET_KIN _
                                         , C_NOTICE_READ_WK _

@@ -109,7 +109,7 @@ Public Class FRM_DL42_001
             If iniVal = "0" Then chkPreview.Checked = False
 
             ' SubF11Syori looks for this file under gstrXlsDirNm and stops if it is missing.
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             m_Joken.Initialize()       '抽出条件パラメータ初期化
             Call ReadIni()

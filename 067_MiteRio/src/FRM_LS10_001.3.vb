@@ -356,7 +356,7 @@ Partial Public Class FRM_LS10_001
             strErr = gcnnMain.ExecuteAdapter(SQL_Select, ds, "")
 
             Select Case strErr
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.Inv
                     Return 15
                 Case Else

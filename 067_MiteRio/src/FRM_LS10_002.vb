@@ -226,7 +226,7 @@ Public Class FRM_LS10_002
 
 			' Inv returns RTN_NO_DATA with no message. Any other failure keeps -255 and sets a
 			' message.
-			If typResult <> Com01Def.Com01Err.Nrm Then
+			If typResult <> Com01Def.Com01Err.Ok Then
 				If typResult = Com01Def.Com01Err.Inv Then
 					iRtn = RTN_NO_DATA
 				Else

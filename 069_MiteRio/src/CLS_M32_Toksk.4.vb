@@ -135,7 +135,7 @@ Partial Public Class CLS_M32_Toksk
                     PO_ErrMsg = PO_ErrMsg & "(" & "得意先マスタ　得意先コード" & "[" & PI_Struct.CD & "]" & ")"
                     iRtn = -115
                     GoTo exit_Renamed
-                Case Is <> Com01Def.Com01Err.Success
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "得意先マスタの更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & "(" & "得意先マスタ　得意先コード" & "[" & PI_Struct.CD & "]" & ")"
                     GoTo exit_Renamed
@@ -187,7 +187,7 @@ exit_Renamed:
             ' the caller's transaction.
             If PI_CanCommit = True Then
                 iErr = m_Com01.BeginTrans()
-                If iErr <> Com01Def.Com01Err.Success Then
+                If iErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo exit_Renamed
                 End If
@@ -223,7 +223,7 @@ exit_Renamed:
                     PO_ErrMsg = PO_ErrMsg & "(" & "得意先マスタ　得意先コード" & "[" & PI_Cd & "]" & ")"
                     iLocal_RtnVal = -115
                     GoTo exit_Renamed
-                Case Is <> Com01Def.Com01Err.Success
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "得意先マスタの更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & "(" & "得意先マスタ　得意先コード" & "[" & PI_Cd & "]" & ")"
                     GoTo exit_Renamed
@@ -417,7 +417,7 @@ exit_Renamed:
                     PO_ErrMsg = PO_ErrMsg & "(" & "請求先項目コピー　請求先コード" & "[" & PI_Struct.SEQSK_CD & "]" & ")"
                     iLocal_RtnVal = -115
                     GoTo exit_Renamed
-                Case Is <> Com01Def.Com01Err.Success
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "得意先マスタの更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & "(" & "請求先項目コピー　請求先コード" & "[" & PI_Struct.SEQSK_CD & "]" & ")"
                     GoTo exit_Renamed

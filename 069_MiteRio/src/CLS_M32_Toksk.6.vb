@@ -597,7 +597,7 @@ Partial Public Class CLS_M32_Toksk
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg += "(得意先マスタ履歴　得意先コード[" & PI_TokskCd & "])"
                     rtn = -115
-                Case Com01Def.Com01Err.None
+                Case Com01Def.Com01Err.Ok
 
                     rtn = 0
 
@@ -723,7 +723,7 @@ Partial Public Class CLS_M32_Toksk
                 ' and without failing. Any other result ends the loop with an error.
                 ComEr = m_Com01.ExecuteAdapter(strSql, ds, "")
 
-                If ComEr = Com01Def.Com01Err.None Then
+                If ComEr = Com01Def.Com01Err.Ok Then
 
                     strSql = ""
                     strSql = "DELETE FROM " & typA(i).tblNm & " WHERE "
@@ -734,7 +734,7 @@ Partial Public Class CLS_M32_Toksk
 
                     ' Only results below None count as failure. Any result equal to or above None
                     ' lets the loop continue.
-                    If ComEr < Com01Def.Com01Err.None Then
+                    If ComEr < Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = typA(i).tblJpnNm & "からの削除に失敗しました" & "(得意先コード[" & PI_DelCd & "])"
                         ' Exit Try skips rtn = 0, so -255 is returned. Finally still runs.
                         Exit Try

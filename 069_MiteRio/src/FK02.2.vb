@@ -181,7 +181,7 @@ Partial Public Module FK02
                         ' 対象となるデータが存在しない
                         intRet = 15
 
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
 
                         ' 取得レコードをグローバル変数に設定
                         SetSirskRec(dstRead.Tables(0).Rows(0), genmFK02_Mode, gusrFK02_Sihsk)
@@ -459,7 +459,7 @@ Partial Public Module FK02
                         ' 対象となるデータが存在しない
                         intRet = 15
 
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
 
                         With gusrFK02_Nounyu
                             ' If several customers share this NOUNYU_CD within the company, the
@@ -657,7 +657,7 @@ Partial Public Module FK02
                         ' 対象となるデータが存在しない
                         intRet = 15
 
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
 
                         With gusrFK02_Chokuso
                             ' Only the first row is loaded. Any NULL column throws on the cast and

@@ -110,7 +110,7 @@ Partial Public Module FK02
                 dstM35_UNSOU = New DataSet
                 objAdp = gcnnMain.ExecuteAdapter(strSQL, dstM35_UNSOU, "")
                 '(3-2-7)データ取得（レコードなしもしくは、データ取得に失敗した場合）
-                If objAdp <> Com01Def.Com01Err.Suc Then
+                If objAdp <> Com01Def.Com01Err.Ok Then
                     ' 検索エラーの場合
                     If objAdp = Com01Def.Com01Err.Inv Then
                         ' Inv returns 15 without a message box, leaving the reaction to the
@@ -265,7 +265,7 @@ Partial Public Module FK02
                 dstM36_SOUFU = New DataSet
                 objAdp = gcnnMain.ExecuteAdapter(strSQL, dstM36_SOUFU, "")
                 '(3-2-7)データ取得（レコードなしもしくは、データ取得に失敗した場合）
-                If objAdp <> Com01Def.Com01Err.Suc Then
+                If objAdp <> Com01Def.Com01Err.Ok Then
                     ' 検索エラーの場合
                     If objAdp = Com01Def.Com01Err.Inv Then
                         FuncRtn = 15
@@ -483,7 +483,7 @@ Partial Public Module FK02
                 ' Runs the base query together with every flag filter appended above.
                 objAdp = gcnnMain.ExecuteAdapter(strSQL.ToString, dstM40_HIN, "")
                 '(3-2-7)データ取得（レコードなしもしくは、データ取得に失敗した場合）
-                If objAdp <> Com01Def.Com01Err.Suc Then
+                If objAdp <> Com01Def.Com01Err.Ok Then
                     ' 検索エラーの場合
                     If objAdp = Com01Def.Com01Err.Inv Then
                         ' Inv returns 15 without a message. Any other failure returns -255 with

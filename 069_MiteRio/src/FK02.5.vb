@@ -140,7 +140,7 @@ Partial Public Module FK02
                     Case Com01Def.Com01Err.Inv
                         FK02_Search_Souko = 15
                         Exit Function
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         strMsg = "倉庫マスタの読み込みに失敗しました。"
                         ' The message is only stored here. Exit Function still runs the Finally
@@ -278,7 +278,7 @@ Partial Public Module FK02
                     Case Com01Def.Com01Err.Inv
                         FK02_Search_Tiku = 15
                         Exit Function
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         strMsg = "地区マスタの読み込みに失敗しました。"
                         Exit Function
@@ -405,7 +405,7 @@ Partial Public Module FK02
                     Case Com01Def.Com01Err.Inv
                         FK02_Search_TokskBnr = 15
                         Exit Function
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         strMsg = "得意先分類マスタの読み込みに失敗しました。"
                         Exit Function
@@ -530,7 +530,7 @@ Partial Public Module FK02
                     Case Com01Def.Com01Err.Inv
                         FK02_Search_SirskBnr = 15
                         Exit Function
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         strMsg = "仕入先分類マスタの読み込みに失敗しました。"
                         Exit Function
@@ -658,7 +658,7 @@ Partial Public Module FK02
                     Case Com01Def.Com01Err.Inv
                         FK02_Search_HinBnr = 15
                         Exit Function
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         strMsg = "商品分類マスタの読み込みに失敗しました。"
                         Exit Function
@@ -774,7 +774,7 @@ Partial Public Module FK02
                     Case Com01Def.Com01Err.Inv
                         FK02_Search_SoukoBnr = 15
                         Exit Function
-                    Case Com01Def.Com01Err.Nml
+                    Case Com01Def.Com01Err.Ok
                     Case Else
                         strMsg = "倉庫分類マスタの読み込みに失敗しました。"
                         Exit Function

@@ -206,7 +206,7 @@ Public Module FK03Mit
             dsData = New DataSet()  '結果を受け取るData
             '   SELECT
             enmRtn = gcnnMain.ExecuteAdapter(strSql, dsData, "")
-            If enmRtn <> Com01Def.Com01Err.Suc Then
+            If enmRtn <> Com01Def.Com01Err.Ok Then
                 '   Invalid cursor state.
                 '   直前にデータセットに対してデータベース(更新)行為を行うと
                 '   このエラーが発生する

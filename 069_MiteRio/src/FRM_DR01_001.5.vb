@@ -667,7 +667,7 @@ Partial Public Class FRM_DR01_001
 
             ds = New DataSet
             lngRtn = FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, ds, "")
-            If lngRtn <> Com01Def.Com01Err.Nml Then
+            If lngRtn <> Com01Def.Com01Err.Ok Then
                 ' Inv is mapped to 15 with an empty message, so callers treat it as "no data". Any
                 ' other failure returns -255 with a message.
                 If lngRtn = Com01Def.Com01Err.Inv Then

@@ -82,7 +82,7 @@ Partial Public Class FRM_DR01_001
             '見積データ履歴を取得する
             Com01Err = gcnnMain.ExecuteAdapter(sbSelect.ToString, dsRead, "")
 
-            If Com01Err <> Com01Def.Com01Err.Suc Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 ' "No data" maps to 15 and leaves PO_ErrMsg empty. Other failures keep -255 and
                 ' set the message.
                 If Com01Err = Com01Def.Com01Err.Inv Then
@@ -278,7 +278,7 @@ ExitRoutine:
             '見積データヘッダを取得する
             Com01Err = gcnnMain.ExecuteAdapter(sbSelect.ToString, dsRead, "")
 
-            If Com01Err <> Com01Def.Com01Err.Suc Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 If Com01Err = Com01Def.Com01Err.Inv Then
                     rtn = 15
                 Else
@@ -391,7 +391,7 @@ ExitRoutine:
             '見積データ明細を取得する
             Com01Err = gcnnMain.ExecuteAdapter(sbSelect.ToString, dsRead, "")
 
-            If Com01Err <> Com01Def.Com01Err.Suc Then
+            If Com01Err <> Com01Def.Com01Err.Ok Then
                 ' "No data" maps to 15 with an empty message. Read_D01_MIT_HD treats 15 as
                 ' success.
                 If Com01Err = Com01Def.Com01Err.Inv Then

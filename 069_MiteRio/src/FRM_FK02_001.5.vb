@@ -157,7 +157,7 @@ Partial Public Class FRM_FK02_001
             iRtn = FK01.gcnnMain.ExecuteAdapter(strSqlToksk, m_ds, "")
 
             'エラーならメッセージ設定
-            If iRtn <> Com01Def.Com01Err.Suc And iRtn <> Com01Def.Com01Err.Inv Then
+            If iRtn <> Com01Def.Com01Err.Ok And iRtn <> Com01Def.Com01Err.Inv Then
                 strErMsg = "得意先マスタの読み込みに失敗しました。"
             End If
 
@@ -293,7 +293,7 @@ Partial Public Class FRM_FK02_001
             iRtn = FK01.gcnnMain.ExecuteAdapter(strSqlToksk, m_ds, "")
 
             'エラーならメッセージ設定
-            If iRtn <> Com01Def.Com01Err.Suc And iRtn <> Com01Def.Com01Err.Inv Then
+            If iRtn <> Com01Def.Com01Err.Ok And iRtn <> Com01Def.Com01Err.Inv Then
                 strErMsg = "得意先マスタの読み込みに失敗しました。（請求先取得）"
             End If
 
@@ -424,7 +424,7 @@ Partial Public Class FRM_FK02_001
             iRtn = FK01.gcnnMain.ExecuteAdapter(strSqlSirsk, m_ds, "")
 
             'エラーならメッセージ設定
-            If iRtn <> Com01Def.Com01Err.Suc And iRtn <> Com01Def.Com01Err.Inv Then
+            If iRtn <> Com01Def.Com01Err.Ok And iRtn <> Com01Def.Com01Err.Inv Then
                 strErMsg = "仕入先マスタの読み込みに失敗しました。"
             End If
 
@@ -555,7 +555,7 @@ Partial Public Class FRM_FK02_001
             iRtn = FK01.gcnnMain.ExecuteAdapter(strSqlSirsk, m_ds, "")
 
             'エラーならメッセージ設定
-            If iRtn <> Com01Def.Com01Err.Suc And iRtn <> Com01Def.Com01Err.Inv Then
+            If iRtn <> Com01Def.Com01Err.Ok And iRtn <> Com01Def.Com01Err.Inv Then
                 strErMsg = "仕入先マスタの読み込みに失敗しました。（支払先取得）"
             End If
 
@@ -686,7 +686,7 @@ Partial Public Class FRM_FK02_001
             iRtn = FK01.gcnnMain.ExecuteAdapter(strSqlNounyu, m_ds, "")
 
             'エラーならメッセージ設定
-            If iRtn <> Com01Def.Com01Err.Suc And iRtn <> Com01Def.Com01Err.Inv Then
+            If iRtn <> Com01Def.Com01Err.Ok And iRtn <> Com01Def.Com01Err.Inv Then
                 strErMsg = "納入先マスタの読み込みに失敗しました。"
             End If
 

@@ -77,7 +77,7 @@ Partial Public Class FRM_FK02_001
             End If
             ret = gcnnMain.ExecuteAdapter(strMSG, m_ds, "")
             ' Inv is not reported as a failure. Only other results show the message.
-            If ret <> Com01Def.Com01Err.Suc And ret <> Com01Def.Com01Err.Inv Then
+            If ret <> Com01Def.Com01Err.Ok And ret <> Com01Def.Com01Err.Inv Then
                 strErrMSG = "口座マスタの読み込みに失敗しました。"
             End If
             ' Exit Sub inside Try still runs Finally, so any message is shown once from there.
@@ -175,7 +175,7 @@ Partial Public Class FRM_FK02_001
                 strMSG += "ORDER BY BS.BUSYO_CD ASC"
             End If
             ret = gcnnMain.ExecuteAdapter(strMSG, m_ds, "")
-            If ret <> Com01Def.Com01Err.Suc And ret <> Com01Def.Com01Err.Inv Then
+            If ret <> Com01Def.Com01Err.Ok And ret <> Com01Def.Com01Err.Inv Then
                 strErrMSG = "部署マスタの読み込みに失敗しました。"
             End If
             Exit Sub

@@ -12,7 +12,7 @@ Partial Public Class FRM_FK03_MIT
     Inherits System.Windows.Forms.Form
 
 #Region " 定数／変数定義 "
-    Private Const C_MITDSP_EXENAME As String = "SeldaFen_D01S.exe"  '起動するPGのファイル名
+    Private Const C_MITDSP_EXENAME As String = "FkHb_D01S.exe"  '起動するPGのファイル名
 
     ''' <summary>
     ''' This blocks the calling thread. It is used only inside bgwKick_DoWork, so the UI thread

@@ -2,12 +2,12 @@ Public Class CLS_M59_Kousei
 
     Const C_CLASS_NAME As String = "CLS_M59_Kousei"               'クラス名
 
-    Public Database As DbAccess                                   '共通クラス
+    Public Database As Com01                                   '共通クラス
 
     '
     '構成品マスタオブジェクトの初期化
     '
-    Public Sub New(ByRef PI_Com01 As DbAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
 
 
         ' All reads, writes and transactions go through this DbAccess, so one is required.
@@ -31,7 +31,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "GetKouseiHin"
         Dim strSQL As String = ""
-        Dim rtn As DbDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim sData As BomHeader = New BomHeader
 
@@ -65,7 +65,7 @@ Public Class CLS_M59_Kousei
             End If
 
             ' Inv is treated as no matching kit.
-            If rtn = DbDefinitions.Com01Err.Inv Then
+            If rtn = Com01Def.Com01Err.Inv Then
                 GetKouseiHin = KouseiDefinitions.cRTN_NOTFOUND
                 ds.Dispose()
                 ds = Nothing
@@ -178,7 +178,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "GetKouseiHin"
         Dim strSQL As String = ""
-        Dim rtn As DbDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
 
         ' Fills the caller's DataSet under table PI_TableNm. The caller owns and disposes it,
         ' unlike the list overload.
@@ -204,7 +204,7 @@ Public Class CLS_M59_Kousei
                 Exit Try
             End If
 
-            If rtn = DbDefinitions.Com01Err.Inv Then
+            If rtn = Com01Def.Com01Err.Inv Then
                 GetKouseiHin = KouseiDefinitions.cRTN_NOTFOUND
                 Exit Try
             End If
@@ -300,7 +300,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "GetOneKousei"
         Dim strSQL As String = ""
-        Dim rtn As DbDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         GetOneKousei = -255
@@ -327,7 +327,7 @@ Public Class CLS_M59_Kousei
                 Exit Try
             End If
 
-            If rtn = DbDefinitions.Com01Err.Inv Then
+            If rtn = Com01Def.Com01Err.Inv Then
                 GetOneKousei = KouseiDefinitions.cRTN_NOTFOUND
                 ds.Dispose()
                 ds = Nothing
@@ -388,7 +388,7 @@ Public Class CLS_M59_Kousei
             If PI_CanCommit = True Then
                 'トランザクションの開始
                 RtnCode = Database.BeginTrans()
-                If RtnCode <> DbDefinitions.Com01Err.Ok Then
+                If RtnCode <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
@@ -462,7 +462,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncInsertHd"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         FncInsertHd = -255
 
         Try
@@ -504,17 +504,17 @@ Public Class CLS_M59_Kousei
 
             'SQL文の実行
             Select Case Database.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データヘッダ　完成品コード[" & PI_AddStruct.KANSEIHIN_CD & "])"
                     FncInsertHd = KouseiDefinitions.cRTN_DUPLICATE
                     Exit Try
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データヘッダ　完成品コード[" & PI_AddStruct.KANSEIHIN_CD & "])"
                     FncInsertHd = KouseiDefinitions.cRTN_LOCK
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Else
                     PO_ErrMsg = "構成品マスタの追加に失敗しました。"
@@ -547,7 +547,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncInsertBd"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         FncInsertBd = -255
 
         Try
@@ -609,17 +609,17 @@ Public Class CLS_M59_Kousei
 
             'SQL文の実行
             Select Case Database.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データボディ　商品コード[" & PI_AddBd.ItemCode & "])"
                     FncInsertBd = KouseiDefinitions.cRTN_DUPLICATE
                     Exit Try
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データボディ　商品コード[" & PI_AddBd.ItemCode & "])"
                     FncInsertBd = KouseiDefinitions.cRTN_LOCK
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Else
                     PO_ErrMsg = "構成品マスタの追加に失敗しました。"
@@ -654,7 +654,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncUpdate_M52_HIN"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
 
         FncUpdate_M52_HIN = -255
 
@@ -676,12 +676,12 @@ Public Class CLS_M59_Kousei
             'SQL文の実行
 
             Select Case Database.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(商品マスタ　商品コード[" & PI_HinCd & "])"
                     FncUpdate_M52_HIN = KouseiDefinitions.cRTN_LOCK
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Else
                     PO_ErrMsg = "構成品フラグの更新に失敗しました。"
@@ -727,7 +727,7 @@ Public Class CLS_M59_Kousei
             If PI_CanCommit = True Then
                 'トランザクションの開始
                 RtnCode = Database.BeginTrans()
-                If RtnCode <> DbDefinitions.Com01Err.Ok Then
+                If RtnCode <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
@@ -810,7 +810,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncUpdateHd"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         FncUpdateHd = -255
 
         Try
@@ -836,17 +836,17 @@ Public Class CLS_M59_Kousei
 
             'SQL文の実行
             Select Case Database.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データヘッダ　完成品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
                     FncUpdateHd = KouseiDefinitions.cRTN_DUPLICATE
                     Exit Try
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データヘッダ　完成品コード[" & PI_UpdStruct.KANSEIHIN_CD & "])"
                     FncUpdateHd = KouseiDefinitions.cRTN_LOCK
                     Exit Try
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '正常終了
                 Case Else
                     PO_ErrMsg = "構成品マスタの更新に失敗しました。"
@@ -892,7 +892,7 @@ Public Class CLS_M59_Kousei
             If PI_CanCommit = True Then
                 'トランザクションの開始
                 RtnCode = Database.BeginTrans()
-                If RtnCode <> DbDefinitions.Com01Err.Ok Then
+                If RtnCode <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
@@ -965,7 +965,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncDeleteHd"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
 
         FncDeleteHd = -255
 
@@ -981,9 +981,9 @@ Public Class CLS_M59_Kousei
 
             'SQL文の実行
             Select Case Database.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '正常終了
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データヘッダ　完成品コード[" & PI_KanseiHinCd & "])"
                     FncDeleteHd = KouseiDefinitions.cRTN_LOCK
@@ -1019,7 +1019,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncDeleteBd"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
 
         FncDeleteBd = -255
 
@@ -1035,9 +1035,9 @@ Public Class CLS_M59_Kousei
 
             'SQL文の実行
             Select Case Database.RunSql(strSQL, 0)
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '正常終了
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、削除処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データボディ　完成品コード[" & PI_KanseiHinCd & "])"
                     FncDeleteBd = KouseiDefinitions.cRTN_LOCK
@@ -1075,7 +1075,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncLockMyRec"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         FncLockMyRec = -255
 
@@ -1098,7 +1098,7 @@ Public Class CLS_M59_Kousei
             RtnCode = Database.ExecuteAdapter(strSQL, ds, "")
 
             Select Case RtnCode
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'カウンター比較
                     If PI_OldCnter <> -1 Then
                         ' One header row per code and company is assumed. A different counter
@@ -1111,13 +1111,13 @@ Public Class CLS_M59_Kousei
                         End If
                     End If
                 ' A lock failure returns the default -255 with a message, not cRTN_LOCK.
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データヘッダ　完成品コード[" & PI_KanseiHinCd & "])"
                     Exit Try
                 ' No row returns cRTN_NOTEXIST, so callers can tell a deleted header from a busy
                 ' one.
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(構成品データヘッダ　完成品コード[" & PI_KanseiHinCd & "])"
                     FncLockMyRec = KouseiDefinitions.cRTN_NOTEXIST
@@ -1167,7 +1167,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncLockHinRec"
         Dim strSQL As String
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         FncLockHinRec = -255
 
@@ -1190,7 +1190,7 @@ Public Class CLS_M59_Kousei
             RtnCode = Database.ExecuteAdapter(strSQL, ds, "")
 
             Select Case RtnCode
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'カウンター比較
                     If PI_OldCnter <> -1 Then
                         If CInt(ds.Tables(0).Rows(0)("CNTER")) <> PI_OldCnter Then
@@ -1200,11 +1200,11 @@ Public Class CLS_M59_Kousei
                             Exit Try
                         End If
                     End If
-                Case DbDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(商品マスタ　商品コード[" & PI_HinCd & "])"
                     Exit Try
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(商品マスタ　商品コード[" & PI_HinCd & "])"
                     FncLockHinRec = KouseiDefinitions.cRTN_NOTEXIST
@@ -1261,7 +1261,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncCheckKaiso"
         Dim strSQL As String = ""
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim Log_tennsoSiji As String
         FncCheckKaiso = -255
@@ -1303,7 +1303,7 @@ Public Class CLS_M59_Kousei
             RtnCode = Database.ExecuteAdapter(strSQL, ds, "")
 
             Select Case RtnCode
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' Adds one per level that finds rows; the caller sets the starting value.
                     ' Example: C is in B and B is in A. Searching up from C finds B (+1), then A
                     ' (+1), then nothing, so PO_kaisoMax grows by 2.
@@ -1318,7 +1318,7 @@ Public Class CLS_M59_Kousei
                     If FncCheckKaiso(PI_SearchUp, cdlst, PO_kaisoMax, PO_ErrMsg) < 0 Then
                         Exit Try
                     End If
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'OK
                     FncCheckKaiso = KouseiDefinitions.cRTN_SEIJOU
                     Exit Try
@@ -1370,7 +1370,7 @@ Public Class CLS_M59_Kousei
 
         Const C_MY_NAME As String = "FncCheckKaiso2"
         Dim strSQL As String = ""
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         FncCheckKaiso2 = -255
 
@@ -1395,12 +1395,12 @@ Public Class CLS_M59_Kousei
             RtnCode = Database.ExecuteAdapter(strSQL, ds, "")
 
             Select Case RtnCode
-                Case DbDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' Any matching line returns 15, kept apart from cRTN_SEIJOU. No matching line
                     ' returns cRTN_SEIJOU, and a read failure returns -255.
                     FncCheckKaiso2 = 15
                     Exit Try
-                Case DbDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'OK
                     FncCheckKaiso2 = KouseiDefinitions.cRTN_SEIJOU
                     Exit Try

@@ -61,16 +61,16 @@ Module MDL_M59_Main
             'テキスト等の描画を、GDI+に変える
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppContext.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             '初期処理
-            If (AppContext.FK01_Initialize(True, msgErr) <> 0) Then
+            If (FK01.FK01_Initialize(True, msgErr) <> 0) Then
                 ' Returning still runs Finally, which shows msgErr and releases the mutex.
                 Exit Sub
             End If
 
             'ログ出力
-            AppContext.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             '///////////////////////////////////////////////////////////////////////////////////////////////////
             Using objForm As New PartsCompositionForm
@@ -81,7 +81,7 @@ Module MDL_M59_Main
             End Using
 
             '終了処理
-            AppContext.FK01_Finalize()
+            FK01.FK01_Finalize()
 
             '///////////////////////////////////////////////////////////////////////////////////////////////////
 

@@ -101,8 +101,8 @@ Public Class PartsCompositionForm
             ' already shown the error.
             If SetSpdDefine() <> 0 Then Exit Sub
 
-            m_clsKousei = New CLS_M59_Kousei(AppContext.gcnnMain)
-            m_clsHin = New CLS_M52_Hin(AppContext.gcnnMain)
+            m_clsKousei = New CLS_M59_Kousei(FK01.gcnnMain)
+            m_clsHin = New CLS_M52_Hin(FK01.gcnnMain)
 
             '隠れ選択入力項目を非表示
             txtItiranHinCd.Visible = False
@@ -130,12 +130,12 @@ Public Class PartsCompositionForm
             With txtItiranKouseiSur
                 .orgMaxValue = CDec(9999999)
                 .orgMinValue = CDec(0)
-                .SetInputFields(7, AppContext.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             With txtItiranKouseiJur
                 .orgMaxValue = CDec(9999999)
                 .orgMinValue = CDec(0)
-                .SetInputFields(7, AppContext.gKetaJUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
             End With
 
             txtKanseiHinCd.Text = ""
@@ -166,13 +166,13 @@ Public Class PartsCompositionForm
         Try
             ' If registering the running program fails, the window settings are not restored and
             ' SubChangeMode(Init) is not called.
-            If FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, msg) < 0 Then Exit Sub  '起動中のプログラムのPG_ID等を管理
+            If FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, msg) < 0 Then Exit Sub  '起動中のプログラムのPG_ID等を管理
 
             'ショートカット設定
             CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtKanseiHinCd", "txtItiranCaseSur", "txtItiranHinCd", "txtItiranIriSur", "txtItiranKouseiSur", "txtItiranKouseiJur"}, True)
 
             '前回のウィンドウサイズを設定
-            If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", wk_ini) = 0 And wk_ini <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wk_ini) = 0 And wk_ini <> "" Then
                 ' A saved minimized state restores nothing, not even the size, so the form never
                 ' reopens minimized.
                 If wk_ini = CStr(FormWindowState.Maximized) Then            '最大化している場合
@@ -181,18 +181,18 @@ Public Class PartsCompositionForm
                 ElseIf wk_ini = CStr(FormWindowState.Minimized) Then        '最小化している場合
 
                 Else                                                        'それ以外の場合
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wk_ini) = 0 And wk_ini <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wk_ini) = 0 And wk_ini <> "" Then
                         ' The saved values are strings converted implicitly. A non-numeric entry
                         ' raises an exception, which is caught below and shown as a message.
                         Me.Width = wk_ini
                     End If
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wk_ini) = 0 And wk_ini <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wk_ini) = 0 And wk_ini <> "" Then
                         Me.Height = wk_ini
                     End If
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", wk_ini) = 0 And wk_ini <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wk_ini) = 0 And wk_ini <> "" Then
                         Me.Top = wk_ini
                     End If
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wk_ini) = 0 And wk_ini <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wk_ini) = 0 And wk_ini <> "" Then
                         Me.Left = wk_ini
                     End If
                 End If
@@ -228,14 +228,14 @@ Public Class PartsCompositionForm
             End If
         End If
 
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         '　ウィンドウの状態を保存する
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
     End Sub
 
     Private Sub FRM_M59_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
@@ -285,13 +285,13 @@ Public Class PartsCompositionForm
             ' and 0 to 9999999.
             If SpdComm.AddNamedStyle_Currency(spdMeisai, C_STYLENAME_IRI_SUR, 0, 0, 999999, True, msg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CType(2, LeadingZero)) <> C_OK Then Exit Try
             If SpdComm.AddNamedStyle_Currency(spdMeisai, C_STYLENAME_CASE_SUR, 0, 0, 99999, True, msg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CType(2, LeadingZero)) <> C_OK Then Exit Try
-            If SpdComm.AddNamedStyle_Currency(spdMeisai, C_STYLENAME_SUR, AppContext.gKetaSUR_SYOSU_DISP, 0, 9999999, True, msg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CType(2, LeadingZero)) <> C_OK Then Exit Try
-            If SpdComm.AddNamedStyle_Currency(spdMeisai, C_STYLENAME_JUR, AppContext.gKetaJUR_SYOSU_DISP, 0, 9999999, True, msg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CType(2, LeadingZero)) <> C_OK Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spdMeisai, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, 0, 9999999, True, msg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CType(2, LeadingZero)) <> C_OK Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spdMeisai, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, 0, 9999999, True, msg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, CType(2, LeadingZero)) <> C_OK Then Exit Try
 
             With spdMeisai.ActiveSheet
                 ' Set while the designer's 489 columns still exist. Index 8 survives the cut to 10
                 ' columns below.
-                .ColumnHeader.Cells(0, enmCol.HinNm2).Text = AppContext.gstrKIKAKU_TITLE
+                .ColumnHeader.Cells(0, enmCol.HinNm2).Text = FK01.gstrKIKAKU_TITLE
 
                 '列数
                 .ColumnCount = 10
@@ -835,7 +835,7 @@ Public Class PartsCompositionForm
             Case enmCol.HinNm
                 lblSetumei.Text = "【品名】この商品の品名です"
             Case enmCol.HinNm2
-                lblSetumei.Text = "【" & AppContext.gstrKIKAKU_TITLE & "】この商品の" & AppContext.gstrKIKAKU_TITLE & "です"
+                lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】この商品の" & FK01.gstrKIKAKU_TITLE & "です"
 
             Case enmCol.IriSur
                 lblSetumei.Text = "【入数】変更した場合、構成数量を入数×ｹｰｽ数で自動計算します"
@@ -1259,7 +1259,7 @@ KEY_HANDLED:
 
             ' Deletes by the code in the text box, outside any worker. On failure the method
             ' returns, and Finally re-enables the form and shows the message.
-            AppContext.FK01_WriteOpeLog("削除", "商品コード: " & txtKanseiHinCd.Text)
+            FK01.FK01_WriteOpeLog("削除", "商品コード: " & txtKanseiHinCd.Text)
 
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -1335,7 +1335,7 @@ KEY_HANDLED:
             lblMode.Text = "新規"
             ' After a copy the grid lines stay as loaded, but the screen is in new mode under the
             ' chosen code, so F5 inserts them as a new bill of materials.
-            lblMode.BackColor = AppContext.gcolorModeNew
+            lblMode.BackColor = FK01.gcolorModeNew
             lblMode.Visible = True
             m_kanseihinCnter = -1
             txtKanseiHinCd.Text = frmF11.txtNewHinCd.Text
@@ -1506,8 +1506,8 @@ KEY_HANDLED:
                         ' material (kaiso2, starting at 1) are added and compared with the
                         ' configured limit. For example, kaiso 2 and kaiso2 3 give 5, which is
                         ' rejected when gunyPRD_KAISO_COUNT is 4 and accepted when it is 5.
-                        If kaiso + kaiso2 > AppContext.gunyPRD_KAISO_COUNT Then
-                            msg = "構成品登録できるのは " & AppContext.gunyPRD_KAISO_COUNT & "階層 までです"
+                        If kaiso + kaiso2 > FK01.gunyPRD_KAISO_COUNT Then
+                            msg = "構成品登録できるのは " & FK01.gunyPRD_KAISO_COUNT & "階層 までです"
                             msg = msg & vbCrLf & .Cells(i, enmCol.HinNm).Text & "(" & .Cells(i, enmCol.HinCd).Text & ")を" & lblHinNm.Text & "の構成部品として登録すると、" & kaiso + kaiso2 & "階層の登録になります）"
                             errRow = i
                             errCol = enmCol.HinCd
@@ -1596,7 +1596,7 @@ KEY_HANDLED:
                 Else
                     kousei.KOUSEI_FL = KouseiDefinitions.genmKouseiFl.SetHin
                 End If
-                kousei.INPMAN = AppContext.gstrInpMan
+                kousei.INPMAN = FK01.gstrInpMan
                 ' The operation follows the mode label: "新規" inserts, and any other text updates.
                 ' After F11 the label is "新規", so the copied lines are inserted under the new
                 ' code.
@@ -1670,19 +1670,19 @@ KEY_HANDLED:
             Select Case PI_WriteData.KousinSiji
                 Case MasterDefinitions.defKousin.Del
                     '削除
-                    AppContext.FK01_WriteOpeLog("更新", "構成部品削除, 商品コード: " & txtKanseiHinCd.Text)
+                    FK01.FK01_WriteOpeLog("更新", "構成部品削除, 商品コード: " & txtKanseiHinCd.Text)
                     rtn = m_clsKousei.FncDelete(PI_WriteData.KANSEIHIN_CD, False, PO_ErrMsg)
                     If rtn <> C_OK Then Exit Try
 
                 Case MasterDefinitions.defKousin.Add
                     '新規追加
-                    AppContext.FK01_WriteOpeLog("追加", "商品コード: " & txtKanseiHinCd.Text)
+                    FK01.FK01_WriteOpeLog("追加", "商品コード: " & txtKanseiHinCd.Text)
                     rtn = m_clsKousei.FncInsert(PI_WriteData, False, PO_ErrMsg)
                     If rtn <> C_OK Then Exit Try
 
                 Case MasterDefinitions.defKousin.Upd
                     '更新
-                    AppContext.FK01_WriteOpeLog("更新", "商品コード: " & txtKanseiHinCd.Text)
+                    FK01.FK01_WriteOpeLog("更新", "商品コード: " & txtKanseiHinCd.Text)
                     rtn = m_clsKousei.FncUpdate(PI_WriteData, False, PO_ErrMsg)
                     If rtn <> C_OK Then Exit Try
 
@@ -1808,7 +1808,7 @@ KEY_HANDLED:
 
             '表示するデータの取得
 
-            AppContext.FK01_WriteOpeLog("表示", "商品コード: " & txtKanseiHinCd.Text)
+            FK01.FK01_WriteOpeLog("表示", "商品コード: " & txtKanseiHinCd.Text)
             rtn = m_clsKousei.GetKouseiHin(Me.txtKanseiHinCd.Text, m_kouseiHin, msg)
             Select Case rtn
                 ' No data for the code is treated as success, and the empty m_kouseiHin then means
@@ -1849,7 +1849,7 @@ KEY_HANDLED:
                 If m_kouseiHin.Count = 0 Then
                     '新規の場合
                     lblMode.Text = "新規"
-                    lblMode.BackColor = AppContext.gcolorModeNew
+                    lblMode.BackColor = FK01.gcolorModeNew
                     lblMode.Visible = True
                     If m_kengenAdd = False Then
                         '追加権限がない場合
@@ -1865,7 +1865,7 @@ KEY_HANDLED:
                 Else
                     '修正の場合
                     lblMode.Text = "修正"
-                    lblMode.BackColor = AppContext.gcolorModeEdt
+                    lblMode.BackColor = FK01.gcolorModeEdt
                     lblMode.Visible = True
                     ' Edit mode needs view, edit or delete permission. Add permission alone is not
                     ' enough.

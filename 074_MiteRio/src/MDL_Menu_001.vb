@@ -97,7 +97,7 @@ Public Module MDL_Menu_001
         Try
             blnTrnsStart = False
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Success Then
+            If ret <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -139,7 +139,7 @@ Public Module MDL_Menu_001
                         PO_ErrMsg = "他の端末で処理中のため、端末マスタを更新できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Success Then
+                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
                     GoTo Exit_Function
                 End If
@@ -156,7 +156,7 @@ Public Module MDL_Menu_001
 
             '端末マスタの更新をする
             ret = gcnnMain.Commit
-            If ret <> ConnectionDefaults.Com01Err.Success Then
+            If ret <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの確定に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -231,7 +231,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
             ' Only results below Success count as failure. Results above it fall through as
             ' success.
             Select Case ret
-                Case Is < ConnectionDefaults.Com01Err.Success
+                Case Is < ConnectionDefaults.Com01Err.Ok
                     PO_ErrMsg = "端末マスタの取得に失敗しました。"
                     GoTo Exit_Function
             End Select
@@ -267,7 +267,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
             '-----　トランザクションの開始
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Success Then
+            If ret <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -308,7 +308,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                         PO_ErrMsg = "他の端末で処理中のため、端末マスタを更新できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Success Then
+                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
                     GoTo Exit_Function
                 End If
@@ -340,7 +340,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                         PO_ErrMsg = "他の端末で処理中のため、起動PGﾃｰﾌﾞﾙを削除できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Success Then
+                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
                     PO_ErrMsg = "起動PGﾃｰﾌﾞﾙの削除に失敗しました。"
                     GoTo Exit_Function
                 End If
@@ -392,7 +392,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
             '-----　トランザクションの開始
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Success Then
+            If ret <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -429,7 +429,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Success Then
+                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
 
                     GoTo Exit_Function
@@ -461,7 +461,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                         PO_ErrMsg = "他の端末で処理中のため、起動PGﾃｰﾌﾞﾙを削除できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Success Then
+                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
                     PO_ErrMsg = "起動PGﾃｰﾌﾞﾙの削除に失敗しました。"
 
                     GoTo Exit_Function
@@ -620,7 +620,7 @@ Bye_Bye:
 
             '-----　トランザクションの開始  
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Success Then
+            If ret <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
 
                 GoTo Exit_Function
@@ -656,7 +656,7 @@ Bye_Bye:
                 PO_ErrMsg = "他の端末で処理中のため、起動プログラムデータを削除できません。"
                 lngResult = -20
                 GoTo Exit_Function
-            ElseIf ret <> ConnectionDefaults.Com01Err.Success Then
+            ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "起動プログラムデータの削除に失敗しました。"
                 GoTo Exit_Function
             End If

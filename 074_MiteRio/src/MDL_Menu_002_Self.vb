@@ -153,7 +153,7 @@ SUCCESS:
     '''            15    : データなし
     '''             0以外: エラー </returns>
     ''' -----------------------------------------------------------------------------
-    Private Function Kakunin_SelfUserID(ByRef PI_cnnAmazon As AmazonConnection,
+    Private Function Kakunin_SelfUserID(ByRef PI_cnnAmazon As Com01,
                                         ByRef PO_ds As DataSet,
                                         ByRef PO_ErrMsg As String) As Integer
         ' Asks for a user ID and loads the license rows with SIYO_KBN = 1 that carry it into
@@ -234,7 +234,7 @@ SUCCESS:
     '''            30    : 登録済み
     '''             0以外: エラー </returns>
     ''' -----------------------------------------------------------------------------
-    Private Function Kakunin_LicenseKey(ByRef PI_cnnAmazon As AmazonConnection,
+    Private Function Kakunin_LicenseKey(ByRef PI_cnnAmazon As Com01,
                                         ByRef PO_ds As DataSet,
                                         ByRef PO_ErrMsg As String) As Integer
         ' Asks for a license key and checks it with FK27_CheckLicenseKey_CanUse. Cancel or blank
@@ -303,7 +303,7 @@ SUCCESS:
     '''             0以外 : エラー 
     ''' </returns>
     ''' -----------------------------------------------------------------------------
-    Private Function Start_License(ByRef PI_udlPath As String, ByRef PI_cnnAmazon As AmazonConnection, ByRef PO_dsLicense As DataSet, ByRef PO_ErrMsg As String) As Integer
+    Private Function Start_License(ByRef PI_udlPath As String, ByRef PI_cnnAmazon As Com01, ByRef PO_dsLicense As DataSet, ByRef PO_ErrMsg As String) As Integer
 
         Dim iFnc As Integer
         Dim sysYmd As String
@@ -434,7 +434,7 @@ SUCCESS:
     ''' query fails or no row is free. It must run inside an open transaction for the lock to last.
     ''' </summary>
     Private Function GetFukurouSelfDB_New(PI_PkType As Integer,
-                                          ByRef PI_cnnAmazon As AmazonConnection,
+                                          ByRef PI_cnnAmazon As Com01,
                                           ByRef PO_selfServerNm As String,
                                           ByRef PO_selfDbNm As String,
                                           ByRef PO_selfUserId As String,
@@ -500,7 +500,7 @@ SUCCESS:
     ''' Writes the start, limit, database and user ID from the row back to LICENSE_TABLE by key.
     ''' Exactly one row must change; any other count is failure.
     ''' </summary>
-    Private Function UpdateAmazon_LicenseTable(ByRef PI_drLicense As DataRow, ByRef PI_cnnAmazon As AmazonConnection, ByRef PO_ErrMsg As String) As Integer
+    Private Function UpdateAmazon_LicenseTable(ByRef PI_drLicense As DataRow, ByRef PI_cnnAmazon As Com01, ByRef PO_ErrMsg As String) As Integer
         Dim iRtn As Integer = -255
         Dim updateSQL As New StringBuilder
         Dim rtnCnt As Integer = 0
@@ -543,7 +543,7 @@ SUCCESS:
     ''' Marks the chosen database as owned by the license key. Exactly one row must change; zero or
     ''' several counts as failure and is left to the caller's rollback.
     ''' </summary>
-    Private Function UpdateAmazon_SelfDatabase(PI_LicenseKey As String, PI_selfServerNm As String, PI_selfDbNm As String, ByRef PI_cnnAmazon As AmazonConnection, ByRef PO_ErrMsg As String) As Integer
+    Private Function UpdateAmazon_SelfDatabase(PI_LicenseKey As String, PI_selfServerNm As String, PI_selfDbNm As String, ByRef PI_cnnAmazon As Com01, ByRef PO_ErrMsg As String) As Integer
         Dim iRtn As Integer = -255
         Dim updateSQL As New StringBuilder
         Dim rtnCnt As Integer = 0
@@ -631,7 +631,7 @@ SUCCESS:
     ''' -----------------------------------------------------------------------------
     Private Function AddOther_License(ByVal PI_udlPath As String,
                                             ByRef PI_drFirstLic As DataRow,
-                                            ByRef PI_cnnAmazon As AmazonConnection,
+                                            ByRef PI_cnnAmazon As Com01,
                                             ByRef PO_ErrMsg As String) As Integer
         ' Registers up to six extra keys, the 2nd to the 7th, on the same database and user ID as
         ' the first license. Each key has its own transaction and is committed before the next

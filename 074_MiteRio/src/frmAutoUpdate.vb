@@ -35,7 +35,7 @@ Public Class frmAutoUpdate
 
             ' For a cloud database server the folder is fixed, and the PC name box holds the web
             ' server's download folder name.
-            If DataAccess.gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud Then
+            If FK01.gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud Then
                 txtSrcDir.Enabled = False
                 btnSansyo.Enabled = False
                 Label6.Text = "Webサーバー上のダウンロードフォルダ名を指定してください"
@@ -46,7 +46,7 @@ Public Class frmAutoUpdate
                 Label6.Text = "コピー元のPC名を指定してください（コピー元と同じ端末の場合はコピーを行いません）"
             End If
 
-            ControlHelpers.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
         Catch ex As Exception
             rtnCode = ex.Message & vbNewLine & vbNewLine & New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString & vbNewLine & New StackTrace().GetFrame(0).GetMethod().Name
         Finally

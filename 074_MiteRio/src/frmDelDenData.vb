@@ -29,7 +29,7 @@ Public Class frmDelDenData
             Me.txtPassword.Text = ""
 
             ' ショートカットキー設定
-            ControlHelpers.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
         Catch ex As Exception
             ' A StackTrace created here has frame 0 set to this method, not the method that threw.
             ' The message therefore names this constructor.
@@ -324,7 +324,7 @@ Public Class frmDelDenData
             ' The query returns every table whose name starts with W, in name order. Each one is
             ' appended after the fixed list and truncated with it.
             L_DS = New DataSet
-            L_Data = DataAccess.gcnnMain.ExecuteAdapter(L_Sql.ToString(), L_DS, "")
+            L_Data = FK01.gcnnMain.ExecuteAdapter(L_Sql.ToString(), L_DS, "")
             Select Case L_Data
                 ' Inv is accepted along with Ok, so finding no work tables still lets the deletion
                 ' go ahead. Any other result leaves rtn at -255, and the caller stops before any
@@ -388,7 +388,7 @@ Public Class frmDelDenData
             '------------------
             ' トランザクション開始
             '------------------
-            If DataAccess.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -407,7 +407,7 @@ Public Class frmDelDenData
             L_Sql.AppendLine(" DATA_NO = 0 ")
             L_Sql.AppendLine(" , EIQ_NO = 0 ")
 
-            If DataAccess.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
+            If FK01.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
                 PO_ErrMsg = "採番管理マスタ親の初期化に失敗しました"
                 Exit Function
             End If
@@ -424,7 +424,7 @@ Public Class frmDelDenData
                 L_Sql.AppendLine(", TUKI_NO_" & i & " = 0 ")
             Next
 
-            If DataAccess.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
+            If FK01.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
                 PO_ErrMsg = "採番管理マスタ子の初期化に失敗しました"
                 Exit Function
             End If
@@ -450,7 +450,7 @@ Public Class frmDelDenData
                     L_Sql.AppendLine("TRUNCATE TABLE [" & m_sDenLst(i).Replace("]", "]]") & "]")
                 End If
 
-                If DataAccess.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
+                If FK01.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
                     PO_ErrMsg = "データの削除に失敗しました（テーブル名：" & m_sDenLst(i) & "）"
                     Exit Function
                 End If
@@ -459,7 +459,7 @@ Public Class frmDelDenData
             '------------------
             ' コミット
             '------------------
-            DataAccess.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' Once the commit is done the flag is cleared, so Finally will not try to roll back.
             L_Tran = False
 
@@ -477,7 +477,7 @@ Public Class frmDelDenData
             ' BeginTrans is rolled back. This also covers an exception thrown by Commit.
             If (rtn <> 0) And
                 L_Tran = True Then
-                DataAccess.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 L_Tran = False
             End If
         End Try

@@ -56,7 +56,7 @@ Public Class frmDelKaisyaData
             ' Clears the preset designer text so the password field always starts empty.
             txtPassword.Text = ""
 
-            ControlHelpers.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
         Catch ex As Exception
             Dim objStack As New StackTrace
@@ -114,7 +114,7 @@ Public Class frmDelKaisyaData
             ' Takes the text before the first colon, e.g. "0012:name" gives "0012".
             strDelKaisya = cboDelKaisya.Text.Substring(0, cboDelKaisya.Text.IndexOf(":"))
 
-            If strDelKaisya = DataAccess.gstrKaiCd Then
+            If strDelKaisya = FK01.gstrKaiCd Then
                 MessageBox.Show("ログイン中の会社データは削除できません", "メインメニュー", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ActiveControl = cboDelKaisya
                 blnFormClose = False

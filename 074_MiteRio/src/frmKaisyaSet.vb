@@ -260,7 +260,7 @@ Public Class frmKaisyaSet
             PO_ErrMsg = ""
             'トランザクションの開始
             w_com01Err = gcnnMain.BeginTrans()
-            If w_com01Err <> ConnectionDefaults.Com01Err.NoErr Then
+            If w_com01Err <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Return intRtn
             End If
@@ -293,7 +293,7 @@ Public Class frmKaisyaSet
                         Return intRtn
                     End If
                     Continue Do
-                ElseIf w_com01Err <> ConnectionDefaults.Com01Err.NoErr Then
+                ElseIf w_com01Err <> ConnectionDefaults.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
                     Return intRtn
                 End If
@@ -305,7 +305,7 @@ Public Class frmKaisyaSet
                 End If
             Loop
             w_com01Err = gcnnMain.Commit()
-            If w_com01Err <> ConnectionDefaults.Com01Err.NoErr Then
+            If w_com01Err <> ConnectionDefaults.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの確定に失敗しました。"
                 Return intRtn
             End If

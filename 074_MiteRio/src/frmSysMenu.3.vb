@@ -93,7 +93,7 @@ Partial Public Class frmSysMenu
             e.Result = -255
             Dim intRtn As Integer = -255
             ' 前画面を閉じ終わるまでここで待つ（最大で約１０秒）
-            If DataAccess.gstrTanmatu = "AS01" Then
+            If FK01.gstrTanmatu = "AS01" Then
                 Thread.Sleep(50)
             Else
                 Dim intCount As Integer = 0

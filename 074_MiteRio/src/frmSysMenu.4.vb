@@ -68,7 +68,7 @@ Partial Public Class frmSysMenu
             End If
 
             Dim strExePathName As String = ""
-            Call Com05_PathBuild(DataAccess.gstrExeDirNm, strExeName, strExePathName)
+            Call Com05_PathBuild(FK01.gstrExeDirNm, strExeName, strExePathName)
 
             'プロセスチェック
             Try

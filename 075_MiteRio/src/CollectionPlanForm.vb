@@ -62,7 +62,7 @@ Public Class CollectionPlanForm
 #Region "構造定義"
 
     Private Structure typResult
-        Dim SimeYmdChkArgs As AppSession.gtypSimeYmdChkArgs        ' 締め日チェック関数の引数
+        Dim SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs        ' 締め日チェック関数の引数
 
         Public Sub Initialize()
             SimeYmdChkArgs.Initialize()
@@ -296,7 +296,7 @@ Public Class CollectionPlanForm
         Try
             ' When this call fails, Load stops, and pnl1 stays hidden because the constructor hid
             ' it. A message from the call switches the form to InitErr in Finally.
-            If AppSession.FK01_UpdateActivePG(gstrPgID, Handle, wstrMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(gstrPgID, Handle, wstrMsg) < 0 Then Exit Sub
 
             SetShortcuts(Me, GcShortcut1, Nothing, True)
             ' 画面の初期化（モードを入力可に変更）
@@ -1125,37 +1125,37 @@ ErrExit:
                             If i = m_ds.Tables.Count - 1 Then
                                 'Grandの時
                                 .FrozenTrailingRowCount = 3
-                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppSession.gcolorGokeiBack
-                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppSession.gcolorGokeiFore
+                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                             Else
                                 'Sumの時
                                 If Com06_SubStr(m_ds.Tables(i).Rows(wintKCnt).Item("SEQSK_CD").ToString, 1, 2) = "＊" Then        '2015/07/13 change from SEQSK_RM
                                     .FrozenTrailingRowCount = 2
-                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppSession.gcolorGokeiBack
-                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppSession.gcolorGokeiFore
+                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                                 Else
                                     .FrozenTrailingRowCount = 1
-                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppSession.gcolorGokeiBack
-                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppSession.gcolorGokeiFore
+                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                                 End If
                             End If
                         Case ReportKind.Jisseki
                             If i = m_ds.Tables.Count - 1 Then
                                 'Grandの時
                                 .FrozenTrailingRowCount = 3
-                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppSession.gcolorGokeiBack
-                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppSession.gcolorGokeiFore
+                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                                .Cells(.RowCount - 3, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                             Else
                                 'Sumの時
                                 If Com06_SubStr(m_ds.Tables(i).Rows(wintKCnt).Item("SEQSK_RM").ToString, 1, 2) = "＊" Then
                                     .FrozenTrailingRowCount = 2
-                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppSession.gcolorGokeiBack
-                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppSession.gcolorGokeiFore
+                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                                    .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                                 Else
                                     ''# 2015/03/02 END
                                     .FrozenTrailingRowCount = 1
-                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppSession.gcolorGokeiBack
-                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppSession.gcolorGokeiFore
+                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                                    .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                                 End If
                             End If
                     End Select

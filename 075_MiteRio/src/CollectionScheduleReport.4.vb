@@ -55,7 +55,7 @@ Partial Module CollectionScheduleReport
         ds_NYUNASHI = Nothing
 
 
-        _collectionRecord = New CollectionRecord(AppSession.gcnnMain)
+        _collectionRecord = New CollectionRecord(FK01.gcnnMain)
 
         Try
             ' The SubMake functions report failure by leaving text in PO_ErrMsg, so it must start
@@ -72,7 +72,7 @@ Partial Module CollectionScheduleReport
             End If
             ds_JI = New DataSet
             ' A negative result from ExecuteAdapter is treated as a failed read.
-            If AppSession.gcnnMain.ExecuteAdapter(sqlCensus.ToString, ds_JI, "担当者別回収予定表") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sqlCensus.ToString, ds_JI, "担当者別回収予定表") < 0 Then
                 PO_ErrMsg = "得意先データの読み込みに失敗しました"
                 GoTo EndProc
             End If
@@ -82,7 +82,7 @@ Partial Module CollectionScheduleReport
                 GoTo EndProc
             End If
             ds_KAISYU = New DataSet
-            If AppSession.gcnnMain.ExecuteAdapter(sqlKaisyu.ToString, ds_KAISYU, "担当者別回収予定表") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sqlKaisyu.ToString, ds_KAISYU, "担当者別回収予定表") < 0 Then
                 PO_ErrMsg = "回収予定データの読み込みに失敗しました"
                 GoTo EndProc
             End If
@@ -96,7 +96,7 @@ Partial Module CollectionScheduleReport
                 GoTo EndProc
             End If
             ds_ZENJI = New DataSet
-            If AppSession.gcnnMain.ExecuteAdapter(sqlZENJI.ToString, ds_ZENJI, "担当者別回収予定表") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sqlZENJI.ToString, ds_ZENJI, "担当者別回収予定表") < 0 Then
                 PO_ErrMsg = "回収予定データの読み込みに失敗しました"
                 GoTo EndProc
             End If
@@ -111,7 +111,7 @@ Partial Module CollectionScheduleReport
             End If
             ds_NYUKIN = New DataSet
             ' Rows here carry DEN_YMD and one amount per payment method.
-            If AppSession.gcnnMain.ExecuteAdapter(sqlNyukin.ToString, ds_NYUKIN, "ds_NYU") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sqlNyukin.ToString, ds_NYUKIN, "ds_NYU") < 0 Then
                 PO_ErrMsg = "回収額データの読み込みに失敗しました"
                 GoTo EndProc
             End If
@@ -125,7 +125,7 @@ Partial Module CollectionScheduleReport
                 GoTo EndProc
             End If
             ds_NYUNASHI = New DataSet
-            If AppSession.gcnnMain.ExecuteAdapter(sqlNASHI.ToString, ds_NYUNASHI, "ds_NYUNASHI") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sqlNASHI.ToString, ds_NYUNASHI, "ds_NYUNASHI") < 0 Then
                 PO_ErrMsg = "回収額データの読み込みに失敗しました"
                 GoTo EndProc
             End If
@@ -159,7 +159,7 @@ Partial Module CollectionScheduleReport
                 'ExecuteAdapterでデータを取得
                 TK_Sql = TK_Sql
                 '＜作成されたSELECT文でテーブルの読込＞
-                If AppSession.gcnnMain.ExecuteAdapter(TK_Sql, ds_JI, TKTBL_Name) < 0 Then
+                If FK01.gcnnMain.ExecuteAdapter(TK_Sql, ds_JI, TKTBL_Name) < 0 Then
                     PO_ErrMsg = "請求締日の読み込みに失敗しました"
                     GoTo EndProc
                 End If
@@ -212,17 +212,17 @@ Partial Module CollectionScheduleReport
                 SIME_YMD_Sql = SIME_YMD_Sql & " FROM D71_NYUKN_HD  "
                 SIME_YMD_Sql = SIME_YMD_Sql & " LEFT JOIN D72_NYUKN_BD AS NYB ON "
                 SIME_YMD_Sql = SIME_YMD_Sql & " NYB.DATA_NO = D71_NYUKN_HD.DATA_NO"
-                SIME_YMD_Sql = SIME_YMD_Sql & "  AND  NYB.KAISYA_CD = '" & EscapeSqlText(AppSession.gstrKaiCd) & "' "
+                SIME_YMD_Sql = SIME_YMD_Sql & "  AND  NYB.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' "
                 SIME_YMD_Sql = SIME_YMD_Sql & " WHERE SEQSK_CD='" & EscapeSqlText(CStr(dtTKTbl.Rows(sa).Item("SEQSK_CD")).Trim) & "'"
                 ' Selects payments dated after the customer's last close and up to ZenYoteiMatu.
                 SIME_YMD_Sql = SIME_YMD_Sql & " AND DEN_YMD > '" & EscapeSqlText(CStr(dtTKTbl.Rows(sa).Item("SIME_YMD"))) & "' AND DEN_YMD<= '" & EscapeSqlText(m_Joken.ZenYoteiMatu) & "' "
-                SIME_YMD_Sql = SIME_YMD_Sql & " AND D71_NYUKN_HD.KAISYA_CD = '" & EscapeSqlText(AppSession.gstrKaiCd) & "' "
+                SIME_YMD_Sql = SIME_YMD_Sql & " AND D71_NYUKN_HD.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' "
                 SIME_YMD_Sql = SIME_YMD_Sql & " ORDER BY SIME_YMD DESC  "
                 SIMETBL_Name = "SEQSK" & sa
                 'ExecuteAdapterでデータを取得
                 SIME_YMD_Sql = SIME_YMD_Sql
                 '＜作成されたSELECT文でテーブルの読込＞
-                If AppSession.gcnnMain.ExecuteAdapter(SIME_YMD_Sql, ds_DENKN, SIMETBL_Name) < 0 Then
+                If FK01.gcnnMain.ExecuteAdapter(SIME_YMD_Sql, ds_DENKN, SIMETBL_Name) < 0 Then
                     PO_ErrMsg = "請求締日の読み込みに失敗しました"
                     GoTo EndProc
                 End If
@@ -238,7 +238,7 @@ Partial Module CollectionScheduleReport
                                             " FROM D71_NYUKN_HD " & _
                                             " LEFT JOIN D72_NYUKN_BD AS NYB ON  " & _
                                             " NYB.DATA_NO = D71_NYUKN_HD.DATA_NO " & _
-                                            " AND NYB.KAISYA_CD = '" & EscapeSqlText(AppSession.gstrKaiCd) & "' " & _
+                                            " AND NYB.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' " & _
                                             " LEFT JOIN(SELECT " & _
                                             " DISTINCT YOT.SIME_YMD,YOT.SEQSK_CD  " & _
                                             " FROM R13_KAISYU_YOTEI AS YOT " & _
@@ -255,7 +255,7 @@ Partial Module CollectionScheduleReport
                     'ExecuteAdapterでデータを取得
                     NYUSIME_Sql = NYUSIME_Sql
                     '＜作成されたSELECT文でテーブルの読込＞
-                    If AppSession.gcnnMain.ExecuteAdapter(NYUSIME_Sql, ds_ZENKN, NYUSIMETBL_Name) < 0 Then
+                    If FK01.gcnnMain.ExecuteAdapter(NYUSIME_Sql, ds_ZENKN, NYUSIMETBL_Name) < 0 Then
                         PO_ErrMsg = "請求締日の読み込みに失敗しました"
                         GoTo EndProc
                     End If
@@ -285,25 +285,25 @@ Partial Module CollectionScheduleReport
                                                                 " DISTINCT YOT.SIME_YMD,YOT.SEQSK_CD  " & _
                                                                 " FROM R13_KAISYU_YOTEI AS YOT " & _
                                                                 " WHERE YOT.SEQSK_CD='" & EscapeSqlText(CStr(dtTKTbl.Rows(sa).Item("SEQSK_CD")).Trim) & "'" & _
-                                                                " AND YOT.KAISYA_CD = '" & EscapeSqlText(AppSession.gstrKaiCd) & "' " & _
+                                                                " AND YOT.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' " & _
                                                                 " AND SIME_YMD <= '" & EscapeSqlText(m_Joken.ZenYoteiMatu) & "') AS SIME ON SIME.SEQSK_CD = D71_NYUKN_HD.SEQSK_CD " & _
                                                                 " WHERE  " & _
                                                                 " DEN_YMD<= '" & EscapeSqlText(m_Joken.ZenYoteiMatu) & "' " & _
                                                                 " AND D71_NYUKN_HD.SEQSK_CD='" & EscapeSqlText(CStr(dtTKTbl.Rows(sa).Item("SEQSK_CD")).Trim) & "'" & _
-                                                                " AND D71_NYUKN_HD.KAISYA_CD = '" & EscapeSqlText(AppSession.gstrKaiCd) & "' " & _
+                                                                " AND D71_NYUKN_HD.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' " & _
                                                                 " AND D71_NYUKN_HD.SIME_YMD > SIME.SIME_YMD " & _
                                                                 " GROUP BY D71_NYUKN_HD.SEQSK_CD,SIME.SIME_YMD ) AS SIME2 ON SIME2.SEQSK_CD = D71_NYUKN_HD.SEQSK_CD " & _
                                                                 " WHERE  " & _
                                                                 " DEN_YMD<= '" & EscapeSqlText(m_Joken.ZenYoteiMatu) & "' " & _
                                                                 " AND D71_NYUKN_HD.SEQSK_CD='" & EscapeSqlText(CStr(dtTKTbl.Rows(sa).Item("SEQSK_CD")).Trim) & "'" & _
                                                                 " AND D71_NYUKN_HD.SIME_YMD > SIME2.SIME2  AND DEN_YMD > SIME2.SIME2  " & _
-                                                                " AND D71_NYUKN_HD.KAISYA_CD = '" & EscapeSqlText(AppSession.gstrKaiCd) & "' " & _
+                                                                " AND D71_NYUKN_HD.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' " & _
                                                                 " GROUP BY D71_NYUKN_HD.SEQSK_CD,SIME2.SIME2 "
                         NYUSIMEGOTBL_Name = "SEQSK" & sa & "NYUSIME" & st
                         'ExecuteAdapterでデータを取得
                         NYUSIMEGO_Sql = NYUSIMEGO_Sql
                         '＜作成されたSELECT文でテーブルの読込＞
-                        If AppSession.gcnnMain.ExecuteAdapter(NYUSIMEGO_Sql, ds_KAISYU, NYUSIMEGOTBL_Name) < 0 Then
+                        If FK01.gcnnMain.ExecuteAdapter(NYUSIMEGO_Sql, ds_KAISYU, NYUSIMEGOTBL_Name) < 0 Then
                             PO_ErrMsg = "請求締日の読み込みに失敗しました"
                             GoTo EndProc
                         End If
@@ -1068,7 +1068,7 @@ Partial Module CollectionScheduleReport
                                             CStr(dtDataTable.Rows(0).Item("JIGYOU_CD")), _
                                             CStr(dtDataTable.Rows(0).Item("JIGYOU_RM")), _
                                             "", _
-                                            "＊" & AppSession.gstrKaiRyk & "計＊", _
+                                            "＊" & FK01.gstrKaiRyk & "計＊", _
                                             "", _
                                             TotalKIN(0), _
                                             TotalKIN(1), _

@@ -86,8 +86,8 @@ Partial Module CollectionScheduleReport
             Me.TanCd = ""
             ' When the setting fixes the office to the login office, the office filter starts set,
             ' so the SQL limits rows to that office unless the field is cleared.
-            If AppSession.gunyKNSK_INIT_JIGYOU = FormDefinitions.genmKnskInitJigyou.LoginJigyou Then
-                Me.BusinessCode = AppSession.gstrInpJigyou         '事業所単一の場合はデフォルトセット
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                Me.BusinessCode = FK01.gstrInpJigyou         '事業所単一の場合はデフォルトセット
             Else
                 Me.BusinessCode = ""
             End If
@@ -104,7 +104,7 @@ Partial Module CollectionScheduleReport
     End Structure
 
     Public Structure typResult
-        Public SimeYmdChkArgs As AppSession.gtypSimeYmdChkArgs
+        Public SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs
         Public Sub Initialize()
             Me.SimeYmdChkArgs.Initialize()
         End Sub
@@ -118,7 +118,7 @@ Partial Module CollectionScheduleReport
         Public DATA_NO As Integer           'データNo
         Public SIME_YMD As String           '締め日
         Public CollectionYmd As String         '回収日予定
-        Public CollectionKindFlag As FormDefinitions.genmKaisyuSyuFl           '回収種別フラグ
+        Public CollectionKindFlag As FKDef.genmKaisyuSyuFl           '回収種別フラグ
         Public CollectionAmount As Decimal        '回収金額
         Public Sub Initialize()
             Me.CompanyCode = ""
@@ -126,7 +126,7 @@ Partial Module CollectionScheduleReport
             Me.DATA_NO = 0
             Me.SIME_YMD = ""
             Me.CollectionYmd = ""
-            Me.CollectionKindFlag = FormDefinitions.genmKaisyuSyuFl.Nasi           '回収種別フラグ
+            Me.CollectionKindFlag = FKDef.genmKaisyuSyuFl.Nasi           '回収種別フラグ
             Me.CollectionAmount = Decimal.Zero
         End Sub
     End Structure
@@ -180,7 +180,7 @@ Partial Module CollectionScheduleReport
         SBsql.AppendLine("WHERE ")
         ' Every filter ends in AND because the NOT IN clause closes the WHERE. Any new filter has
         ' to be added before it, or the statement breaks.
-        SBsql.AppendLine(" TK.KAISYA_CD = '" & Replace(AppSession.gstrKaiCd, "'", "''") & "' AND ")
+        SBsql.AppendLine(" TK.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND ")
 
         '画面による絞込み
         With m_Joken
@@ -216,7 +216,7 @@ Partial Module CollectionScheduleReport
             SBsql.AppendLine(" TK.SIME_TYPE <> '" & 2 & "' AND")
             ' The subquery lists customers who have a receipt in the month. NOT IN keeps only
             ' those with none.
-            SBsql.AppendLine(" TK.KAISYA_CD = '" & Replace(AppSession.gstrKaiCd, "'", "''") & "' AND ")
+            SBsql.AppendLine(" TK.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND ")
         End With
 
         '要回収得意先数０社は除く
@@ -280,7 +280,7 @@ Partial Module CollectionScheduleReport
                 SBsql.AppendLine(" NYH.SEQSK_CD <= '" & Replace(.SlipCodeTo, "'", "''") & "' AND")
             End If
             SBsql.AppendLine(" TK.SIME_TYPE <> '" & 2 & "' AND")
-            SBsql.AppendLine(" NYH.KAISYA_CD ='" & Replace(AppSession.gstrKaiCd, "'", "''") & "' AND")
+            SBsql.AppendLine(" NYH.KAISYA_CD ='" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND")
 
         End With
         ' ForecastMonth is a year-month prefix. Appending 01 and 99 turns it into a string range

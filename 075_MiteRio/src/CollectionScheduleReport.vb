@@ -11,7 +11,7 @@ Partial Module CollectionScheduleReport
     Public m_JokenSql As New System.Text.StringBuilder()
     Public m_JokenSqlJI As New System.Text.StringBuilder()
 
-    Private _commonHelper As CommonHelper
+    Private _commonHelper As Com01
 
     ''' <summary>
     ''' VB upper bound 3 gives four slots, indexes 0 to 3, one per reporting period.

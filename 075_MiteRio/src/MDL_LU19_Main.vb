@@ -52,14 +52,14 @@ Module MDL_LU19_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppSession.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
-            If AppSession.FK01_Initialize(True, strErrMsg) <> 0 Then
+            If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                 Exit Sub
             End If
 
             'ﾛｸﾞ用Writeメソッド(起動をロギング)
-            AppSession.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             Using frmMenu As New CollectionPlanForm()
                 ' A form that set DialogResult to Abort while being constructed is disposed
@@ -69,7 +69,7 @@ Module MDL_LU19_Main
                 End If
             End Using
 
-            AppSession.FK01_Finalize()
+            FK01.FK01_Finalize()
 
             Exit Sub
 

@@ -12,7 +12,7 @@ Module MDL_LS20_Main
     Public SharedDataSet As DataSet
 
     Public m_Joken As PaymentSchedule.Joken = Nothing
-    Public m_frmSyori As ProcessingForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     ''' <summary>
     ''' メインエントリーポイント

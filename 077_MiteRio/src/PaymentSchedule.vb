@@ -658,7 +658,7 @@ Module PaymentSchedule
 
                     '支払処理（締め処理）をしない発注先の場合(判定しない)
                     If gunySIHAKYOKA_KBN = 0 AndAlso
-                                   UserContext.FK02_Search_Sihsk(strKensakuKey, False, UserContext.UsageKind.SiyoAll, "", 0, 0) = 0 Then
+                                   FK02.FK02_Search_Sihsk(strKensakuKey, False, FK02.UsageKind.SiyoAll, "", 0, 0) = 0 Then
 
                         '締め処理をしているか、日付を元に判定'//ADD 2015/04/23 ↓↓↓↓↓↓
                         Dim str締処理後日付 As String = ""

@@ -125,21 +125,21 @@ Public Class PaymentScheduleForm
             ' Size and position are restored only when the saved state is neither maximized nor
             ' minimized. A non-numeric saved value makes CInt throw, which aborts the form through
             ' the Catch block.
-            If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", wWinstate) = 0 And wWinstate <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wWinstate) = 0 And wWinstate <> "" Then
                 If wWinstate = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf wWinstate <> CStr(FormWindowState.Minimized) Then
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wWinstate) = 0 And wWinstate <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wWinstate) = 0 And wWinstate <> "" Then
                         Me.Width = CInt(wWinstate)
                     End If
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wWinstate) = 0 And wWinstate <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wWinstate) = 0 And wWinstate <> "" Then
                         Me.Height = CInt(wWinstate)
                     End If
 
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", wWinstate) = 0 And wWinstate <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wWinstate) = 0 And wWinstate <> "" Then
                         Me.Top = CInt(wWinstate)
                     End If
-                    If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wWinstate) = 0 And wWinstate <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wWinstate) = 0 And wWinstate <> "" Then
                         Me.Left = CInt(wWinstate)
                     End If
                 End If
@@ -147,14 +147,14 @@ Public Class PaymentScheduleForm
 
             ' Preview is unchecked only when the setting reads exactly "0". A missing key or
             ' failed read leaves it checked.
-            If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", wWinstate) = 0 And wWinstate = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", wWinstate) = 0 And wWinstate = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
             ' The same rule as Preview: only an explicit "0" unchecks it.
-            If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "ShowAddShaDen", wWinstate) = 0 And wWinstate = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ShowAddShaDen", wWinstate) = 0 And wWinstate = "0" Then
                 chkShowAddShaDen.Checked = False
             Else
                 chkShowAddShaDen.Checked = True
@@ -165,10 +165,10 @@ Public Class PaymentScheduleForm
             '処理モードの決定
             '******************************************************************************
             ' 支払予定表_支払作成権限
-            If AppContext.FK01_GetKengen("D81", AppContext.gstrInpMan, wKengen, wMsg) <> RTN_OK Then Exit Sub
-            m_Kengen_SihaAdd = AppContext.FK01_Kengen_CanAdd(wKengen)
+            If FK01.FK01_GetKengen("D81", FK01.gstrInpMan, wKengen, wMsg) <> RTN_OK Then Exit Sub
+            m_Kengen_SihaAdd = FK01.FK01_Kengen_CanAdd(wKengen)
 
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppContext.gstrPgID & "_" & AppContext.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
             ' m_Joken is reset before ReadIni, because ReadIni overwrites Jogai_All0 only when a
             ' saved value exists.
             MDL_LS20_Main.m_Joken.Initialize()
@@ -196,7 +196,7 @@ Public Class PaymentScheduleForm
             txtKikanFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
             ' InvariantInfo keeps Gregorian year digits even under a Japanese-era calendar
             ' culture. The From date is always day 01 of the current month.
-            txtKikanTo.Text = DateUtils.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtKikanTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
             '支払先コード
             txtSihskCdFr.Text = ""
@@ -209,7 +209,7 @@ Public Class PaymentScheduleForm
             FK04.FK04_GetComboSelectIndex(cboJigyou, MDL_LS20_Main.m_Joken.SirJigyouCd, True, -1, 0)
 
             'WRN_2019-1021 支払予定作成【No.10】
-            If AppContext.gunySIHAKYOKA_KBN = AppDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
                 lblSihaKyoka1.Visible = False
                 lblSihaKyoka2.Visible = False
             Else
@@ -239,7 +239,7 @@ Public Class PaymentScheduleForm
         Try
 
             'ActiveMdiChild　isnothingのためここで使用中PG変更
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, wMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, wMsg) < 0 Then Exit Sub
             'ショートカットキー設定
             CtlDef.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
 
@@ -264,31 +264,31 @@ Public Class PaymentScheduleForm
     Private Sub PaymentScheduleForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         '終了ログ
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         ' WindowState書き込み
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
         ' 画面幅書き込み
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
         ' 画面高さ書き込み
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
         ' 画面Top書き込み
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
         ' 画面left書き込み
-        Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         ' Written as "1" or "0", because the constructor treats only "0" as unchecked.
         If chkPreview.Checked = True Then
-            Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         If chkShowAddShaDen.Checked = True Then
-            Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "ShowAddShaDen", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ShowAddShaDen", "1")
         Else
-            Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "ShowAddShaDen", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ShowAddShaDen", "0")
         End If
 
         'Iniファイル出力書き込み
@@ -462,14 +462,14 @@ Public Class PaymentScheduleForm
 
             'ログ出力 2019-12-09
             '２．操作ログの集計対象情報出力
-            AppContext.FK01_WriteOpeLog("集計", _
+            FK01.FK01_WriteOpeLog("集計", _
                             "支払予定日: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & ", " &
                             "支払先コード: " & txtSihskCdFr.Text & " ～ " & txtSihskCdTo.Text _
                            )
 
             '処理中画面
             Me.spdMain.Visible = False
-            MDL_LS20_Main.m_frmSyori = New ProcessingForm(Me, True, "データ取得中", "データ表示中")
+            MDL_LS20_Main.m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
             MDL_LS20_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
             'データ取得
@@ -507,7 +507,7 @@ Public Class PaymentScheduleForm
             End If
 
             'Fromのバックグラウンドを閉じない（手動集計結果が上記メッセージで見づらい）
-            AppContext.FK01_FncToTopGamen(Me.Handle, errMSG)
+            FK01.FK01_FncToTopGamen(Me.Handle, errMSG)
 
             MDL_LS20_Main.m_frmSyori.Close()
             MDL_LS20_Main.m_frmSyori = Nothing
@@ -524,7 +524,7 @@ PROC_EXIT:
             Try
                 'クローズされていなければクローズする
                 If MDL_LS20_Main.m_frmSyori IsNot Nothing Then
-                    AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     MDL_LS20_Main.m_frmSyori.Close()
                     MDL_LS20_Main.m_frmSyori = Nothing
                 End If
@@ -806,20 +806,20 @@ PROC_EXIT:
                         '営業担当別、支払先事の表示
                         '合計行のフォーマット設定
                         .FrozenTrailingRowCount = 2
-                        .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppContext.gcolorGokeiBack
-                        .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppContext.gcolorGokeiFore
+                        .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                        .Cells(.RowCount - 2, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                     Else
                         .FrozenTrailingRowCount = 1
-                        .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).BackColor = AppContext.gcolorGokeiBack
-                        .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = AppContext.gcolorGokeiFore
+                        .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                        .Cells(.RowCount - 1, 0, .RowCount - 1, .ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
                     End If
 
                     'WRN_2019-0808 合計行の摘要欄で枠がずれる(訂正)
                     Dim rowStart As Integer = .RowCount - .FrozenTrailingRowCount
                     .Cells(rowStart, enmCol.AddSihaDen, .RowCount - 1, enmCol.AddSihaDen).StyleName = C_STYLENAME_TEXT_CENTER
                     .Cells(rowStart, enmCol.AddSihaDen, .RowCount - 1, enmCol.AddSihaDen).Text = ""
-                    .Cells(rowStart, enmCol.AddSihaDen, .RowCount - 1, enmCol.AddSihaDen).BackColor = AppContext.gcolorGokeiBack
-                    .Cells(rowStart, enmCol.AddSihaDen, .RowCount - 1, enmCol.AddSihaDen).ForeColor = AppContext.gcolorGokeiFore
+                    .Cells(rowStart, enmCol.AddSihaDen, .RowCount - 1, enmCol.AddSihaDen).BackColor = FK01.gcolorGokeiBack
+                    .Cells(rowStart, enmCol.AddSihaDen, .RowCount - 1, enmCol.AddSihaDen).ForeColor = FK01.gcolorGokeiFore
                 End With
 
             Next
@@ -960,7 +960,7 @@ PROC_EXIT:
 
             'ログ出力
             For i As Integer = 0 To sihaDenInfoList.Count - 1
-                AppContext.FK01_WriteOpeLog("作成", _
+                FK01.FK01_WriteOpeLog("作成", _
                                  "支払予定日: " & sihaDenInfoList(i).CollectionDate & ", " &
                                  "支払先コード: " & sihaDenInfoList(i).PayeeCode _
                                  )
@@ -974,7 +974,7 @@ PROC_EXIT:
             Me.Enabled = True
 
             'Fromのバックグラウンドを閉じない（手動集計結果が上記メッセージで見づらい）
-            AppContext.FK01_FncToTopGamenEx(Me.Handle, "")
+            FK01.FK01_FncToTopGamenEx(Me.Handle, "")
             Me.Show()
             ' After creation the grid is hidden, because its status column no longer matches the
             ' database until the next search.
@@ -992,7 +992,7 @@ PROC_EXIT:
             errMSG = ex.Message & vbCrLf & vbCrLf & st.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & st.GetFrame(0).GetMethod.Name
         Finally
             'Fromのバックグラウンドを閉じない（手動集計結果が上記メッセージで見づらい）
-            AppContext.FK01_FncToTopGamenEx(Me.Handle, "")
+            FK01.FK01_FncToTopGamenEx(Me.Handle, "")
             Me.Show()
             Me.Enabled = True
             If errMSG <> "" Then MessageBox.Show(errMSG, "支払予定表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -1026,14 +1026,14 @@ PROC_EXIT:
             Me.Cursor = Cursors.WaitCursor
 
             'エクセルデザインファイル存在チェック
-            If Com05.Com05_CheckFileExist(AppContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 wMsg = "デザインファイルがありません" & vbNewLine _
-                        & "(" & AppContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                        & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 GoTo PROC_EXIT
             End If
 
             'ログ出力
-            AppContext.FK01_WriteOpeLog("印刷", _
+            FK01.FK01_WriteOpeLog("印刷", _
                              cboTyohyo.Text & ", " &
                              "支払予定日: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & ", " &
                              "支払先コード: " & txtSihskCdFr.Text & " ～ " & txtSihskCdTo.Text _
@@ -1045,7 +1045,7 @@ PROC_EXIT:
             Dim Hubtt As String = ""
 
             '前回使用プリンタ
-            Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Shopri)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Shopri)
 
             '順番　１、前回使用プリンタ（ネットワーク含む）　２、基本使うプリンタ（ネットワーク含む）
             Dim prtNm As String = ""
@@ -1064,7 +1064,7 @@ PROC_EXIT:
 
             ' The process-wide default printer is switched for this job. Finally always switches
             ' it back to gstrDefaultPrinterNm.
-            AppContext.FK01_SetDefaultPrinter(prtNm)
+            FK01.FK01_SetDefaultPrinter(prtNm)
 
 
             ' Passes False, so no per-group sheet names are written for printing.
@@ -1072,7 +1072,7 @@ PROC_EXIT:
 
             ' The preview form gets the document built by PrintCommon under the report name
             ' "支払予定表", which must match the name passed to Report.Start.
-            Dim oPriForm As New FRM_COM01_Preview("支払予定表", AppContext.gstrMyTmpDirNm & "\" & "支払予定表", prtNm)
+            Dim oPriForm As New FRM_COM01_Preview("支払予定表", FK01.gstrMyTmpDirNm & "\" & "支払予定表", prtNm)
             oPriForm.SetDocument(XlsxReport1.GetDocument("支払予定表"))
 
             If chkPreview.Checked = True Then
@@ -1093,11 +1093,11 @@ PROC_EXIT:
             wMsg = ex.Message & vbCrLf & vbCrLf & st.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & st.GetFrame(0).GetMethod.Name
         Finally
             'プリンタを標準プリンタに戻す
-            AppContext.FK01_SetDefaultPrinter(AppContext.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
             Try
                 'クローズされていなければクローズする
                 If MDL_LS20_Main.m_frmSyori IsNot Nothing Then
-                    AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     MDL_LS20_Main.m_frmSyori.Close()
                     MDL_LS20_Main.m_frmSyori = Nothing
                 End If
@@ -1134,7 +1134,7 @@ PROC_EXIT:
             Me.Cursor = Cursors.WaitCursor
 
             'ログ出力
-            AppContext.FK01_WriteOpeLog("エクセル", _
+            FK01.FK01_WriteOpeLog("エクセル", _
                              cboTyohyo.Text & ", " &
                              "支払予定日: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & ", " &
                              "支払先コード: " & txtSihskCdFr.Text & " ～ " & txtSihskCdTo.Text _
@@ -1177,7 +1177,7 @@ PROC_EXIT:
             Try
                 'クローズされていなければクローズする
                 If MDL_LS20_Main.m_frmSyori IsNot Nothing Then
-                    AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     MDL_LS20_Main.m_frmSyori.Close()
                     MDL_LS20_Main.m_frmSyori = Nothing
                 End If
@@ -1208,14 +1208,14 @@ PROC_EXIT:
             PO_ErrMsg = ""
 
             'エクセルデザインファイル存在チェック
-            If Com05.Com05_CheckFileExist(AppContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" & vbNewLine _
-                        & "(" & AppContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                        & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 GoTo PROC_EXIT
             End If
 
             '処理中画面
-            MDL_LS20_Main.m_frmSyori = New ProcessingForm(Me, True, "データ出力中")
+            MDL_LS20_Main.m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             MDL_LS20_Main.m_frmSyori.SetBarValue(1, 0, 0)   'データ出力中なのでサーバ処理が終わっていない
 
             '出力条件を画面から得る
@@ -1268,7 +1268,7 @@ PROC_EXIT:
             If PrintData(PI_ForExcel) < RTN_OK Then Exit Function
 
             Dim wasHnd As IntPtr = Me.Handle
-            AppContext.FK01_FncToTopGamen(wasHnd, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(wasHnd, PO_ErrMsg)
 
             MDL_LS20_Main.m_frmSyori.Close()
             MDL_LS20_Main.m_frmSyori = Nothing
@@ -1313,7 +1313,7 @@ PROC_EXIT:
             '処理中画面
             MDL_LS20_Main.m_frmSyori.SetBarValue(prtAll, 0, 0)   'データ出力中なのでサーバ処理が終わっていない
 
-            ExcelOut.FileName = AppContext.gstrXlsDirNm & "\" & m_ExcelTemplateNm       'デザインエクセル
+            ExcelOut.FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm       'デザインエクセル
             ExcelOut.Report.Start(AdvanceSoftware.VBReport.ReportMode.Speed, "支払予定表")
             ExcelOut.Report.File()
 
@@ -1334,8 +1334,8 @@ PROC_EXIT:
                     KaiPage(CStr(tbl.Rows(0)("GRP_CD")), CStr(tbl.Rows(0)("GRP_RM")), True, PI_ForExcel)
                 End If
 
-                ExcelOut.Cell("**会社コード").Value = AppContext.gstrKaiCd
-                ExcelOut.Cell("**会社略名").Value = AppContext.gstrKaiRyk
+                ExcelOut.Cell("**会社コード").Value = FK01.gstrKaiCd
+                ExcelOut.Cell("**会社略名").Value = FK01.gstrKaiRyk
                 ExcelOut.Cell("**条件").Value = m_prtJoken
                 ExcelOut.Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
@@ -1499,8 +1499,8 @@ PROC_EXIT:
             ' Header cells belong to each page, so they are written again after every break.
             ExcelOut.Page.Repeat(1, m_Design_PageRow)
 
-            ExcelOut.Cell("**会社コード").Value = AppContext.gstrKaiCd
-            ExcelOut.Cell("**会社略名").Value = AppContext.gstrKaiRyk
+            ExcelOut.Cell("**会社コード").Value = FK01.gstrKaiCd
+            ExcelOut.Cell("**会社略名").Value = FK01.gstrKaiRyk
             ExcelOut.Cell("**条件").Value = m_prtJoken
             ExcelOut.Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
@@ -1613,7 +1613,7 @@ PROC_EXIT:
         Try
 
             '前回全額ゼロ除外
-            If Com05.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "ZenkaiZeroJogai", wIniDir) >= 0 And wIniDir <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiZeroJogai", wIniDir) >= 0 And wIniDir <> "" Then
                 ' Only the exact text "True" sets the flag, which matches how WriteIni writes a
                 ' Boolean with CStr.
                 If wIniDir = "True" Then
@@ -1650,7 +1650,7 @@ PROC_EXIT:
         Try
 
             '前回全額ゼロ除外
-            Com05.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "ZenkaiZeroJogai", CStr(MDL_LS20_Main.m_Joken.Jogai_All0))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiZeroJogai", CStr(MDL_LS20_Main.m_Joken.Jogai_All0))
 
             WriteIni = RTN_OK
 
@@ -1671,10 +1671,10 @@ PROC_EXIT:
     Private Function SetSihaData(ByRef PO_sihaDenInfo As List(Of PaymentSlipGenerator.SihaDenInfo), _
                                  ByRef PO_ErrMsg As String) As Integer
 
-        Dim saibanHyo As AppContext.typSaiban
+        Dim saibanHyo As FK01.typSaiban
         Dim dataid As Integer                   '処理結果
         Dim tgtRows As DataRow()                '対象データ行
-        Dim chkArgs As AppContext.gtypSimeYmdChkArgs '締日取得関数の引数
+        Dim chkArgs As FK01.gtypSimeYmdChkArgs '締日取得関数の引数
 
         SetSihaData = RTN_NG
 
@@ -1683,14 +1683,14 @@ PROC_EXIT:
             PO_ErrMsg = ""
 
             '採番方法取得（Ｊ伝票区分='3'）
-            dataid = AppContext.FK01_GetSaiban(False, "3", Format(CDate(AppContext.gcnnMain.GetSvrTime(False)), "yyyyMMdd"),
+            dataid = FK01.FK01_GetSaiban(False, "3", Format(CDate(FK01.gcnnMain.GetSvrTime(False)), "yyyyMMdd"),
                     saibanHyo.SAIBANHOU, saibanHyo.DATA_NO, saibanHyo.DEN_NO, PO_ErrMsg, saibanHyo.MIN_NO, saibanHyo.MAX_NO)
             ' A non-zero result from FK01_GetSaiban ends the whole run with the message it filled
             ' into PO_ErrMsg.
             If dataid <> 0 Then GoTo PROC_EXIT
             ' Slips are numbered automatically under denpyo kind "3". With manual numbering there
             ' is no number to give, so nothing is built.
-            If saibanHyo.SAIBANHOU = AppDefinitions.genmSaibanHou.Nyuryoku Then
+            If saibanHyo.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 PO_ErrMsg = "採番方法が手入力の場合は支払ﾃﾞｰﾀを作成できません"
                 GoTo PROC_EXIT
             End If
@@ -1719,13 +1719,13 @@ PROC_EXIT:
                             End If
 
                             '入力可能年月日範囲外はエラー
-                            If (Trim(AppContext.gunyINP_MIN_YMD) <> "" AndAlso chgYmd < AppContext.gunyINP_MIN_YMD) OrElse
-                                (Trim(AppContext.gunyINP_MAX_YMD) <> "" AndAlso chgYmd > AppContext.gunyINP_MAX_YMD) Then
+                            If (Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso chgYmd < FK01.gunyINP_MIN_YMD) OrElse
+                                (Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso chgYmd > FK01.gunyINP_MAX_YMD) Then
 
                                 PO_ErrMsg = "支払予定日が入力可能年月日範囲外のデータがあるため、登録できません。" & vbCrLf &
                                     "(" & .Cells(j, enmCol.SihskRm).Text.Trim _
                                     & "、支払先ｺｰﾄﾞ= " & .Cells(j, enmCol.SihskCd).Text.Trim _
-                                    & "、支払予定日＝" & DateUtils.Com06_DayFmt(chgYmd) & " )"
+                                    & "、支払予定日＝" & Com06.Com06_DayFmt(chgYmd) & " )"
                                 ' The first failing row stops the whole run and the list is
                                 ' discarded, so no slip is made for any ticked row until every
                                 ' ticked row passes.
@@ -1734,41 +1734,41 @@ PROC_EXIT:
                             End If
 
                             '支払先マスタ読込
-                            UserContext.FK02_Search_Sihsk(.Cells(j, enmCol.SihskCd).Text.Trim, False, UserContext.UsageKind.SiyoAll, "", 0, 0)
+                            FK02.FK02_Search_Sihsk(.Cells(j, enmCol.SihskCd).Text.Trim, False, FK02.UsageKind.SiyoAll, "", 0, 0)
 
                             '取引先がマスタ画面で使用不可にした場合　（2013-09-08）
-                            If UserContext.gusrFK02_Sihsk.SIYO_KBN = AppDefinitions.genmSiyoKbn.SiyoNashi Then
+                            If FK02.gusrFK02_Sihsk.SIYO_KBN = FKDef.genmSiyoKbn.SiyoNashi Then
 
                                 PO_ErrMsg = "使用区分が「使用しない」のため支払伝票を登録できません" & vbCrLf &
                                     "(" & .Cells(j, enmCol.SihskRm).Text.Trim _
                                     & "、支払先ｺｰﾄﾞ= " & .Cells(j, enmCol.SihskCd).Text.Trim _
-                                    & "、支払予定日＝" & DateUtils.Com06_DayFmt(chgYmd) & " )"
+                                    & "、支払予定日＝" & Com06.Com06_DayFmt(chgYmd) & " )"
                                 GoTo PROC_EXIT
 
                             End If
 
-                            chkArgs = New AppContext.gtypSimeYmdChkArgs()
+                            chkArgs = New FK01.gtypSimeYmdChkArgs()
 
                             '支払締日算出
-                            If AppContext.gunySIHAKYOKA_KBN = AppDefinitions.genmKyokaKbn.No AndAlso dataid = 0 Then
+                            If FK01.gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.No AndAlso dataid = 0 Then
                                 Dim chknewYMD As String = ""
                                 chkArgs.Initialize()
-                                chkArgs.SIME_TYPE = UserContext.gusrFK02_Sihsk.SIME_TYPE
-                                chkArgs.KAISYU_CD(0) = UserContext.gusrFK02_Sihsk.KAISYU_CD_TUDO
+                                chkArgs.SIME_TYPE = FK02.gusrFK02_Sihsk.SIME_TYPE
+                                chkArgs.KAISYU_CD(0) = FK02.gusrFK02_Sihsk.KAISYU_CD_TUDO
                                 ' Closing days are padded to two digits, so a closing day of 5
                                 ' becomes "05".
-                                chkArgs.SIME_YMD(1) = UserContext.gusrFK02_Sihsk.SIME_YMD1.ToString.PadLeft(2, "0"c)
-                                chkArgs.KAISYU_CD(1) = UserContext.gusrFK02_Sihsk.KAISYU_CD1.Trim
-                                chkArgs.SIME_YMD(2) = UserContext.gusrFK02_Sihsk.SIME_YMD2.ToString.PadLeft(2, "0"c)
-                                chkArgs.KAISYU_CD(2) = UserContext.gusrFK02_Sihsk.KAISYU_CD3.Trim
-                                chkArgs.SIME_YMD(3) = UserContext.gusrFK02_Sihsk.SIME_YMD3.ToString.PadLeft(2, "0"c)
-                                chkArgs.KAISYU_CD(3) = UserContext.gusrFK02_Sihsk.KAISYU_CD3.Trim
+                                chkArgs.SIME_YMD(1) = FK02.gusrFK02_Sihsk.SIME_YMD1.ToString.PadLeft(2, "0"c)
+                                chkArgs.KAISYU_CD(1) = FK02.gusrFK02_Sihsk.KAISYU_CD1.Trim
+                                chkArgs.SIME_YMD(2) = FK02.gusrFK02_Sihsk.SIME_YMD2.ToString.PadLeft(2, "0"c)
+                                chkArgs.KAISYU_CD(2) = FK02.gusrFK02_Sihsk.KAISYU_CD3.Trim
+                                chkArgs.SIME_YMD(3) = FK02.gusrFK02_Sihsk.SIME_YMD3.ToString.PadLeft(2, "0"c)
+                                chkArgs.KAISYU_CD(3) = FK02.gusrFK02_Sihsk.KAISYU_CD3.Trim
 
-                                dataid = AppContext.FK01_CalcSimeYmd(chgYmd, chkArgs.SIME_TYPE, chkArgs.SIME_YMD, chkArgs.KET_MD, chknewYMD)
+                                dataid = FK01.FK01_CalcSimeYmd(chgYmd, chkArgs.SIME_TYPE, chkArgs.SIME_YMD, chkArgs.KET_MD, chknewYMD)
 
                                 '締切済期間チェック
-                                If UserContext.gusrFK02_Sihsk.SHA_SIM_YMD <> "" Then
-                                    Dim temp2 As String = DateUtils.Com06_99toDD(UserContext.gusrFK02_Sihsk.SHA_SIM_YMD)
+                                If FK02.gusrFK02_Sihsk.SHA_SIM_YMD <> "" Then
+                                    Dim temp2 As String = Com06.Com06_99toDD(FK02.gusrFK02_Sihsk.SHA_SIM_YMD)
                                     ' Both values are yyyyMMdd strings. A computed closing date on
                                     ' or before the closed-through date is refused, and equality
                                     ' counts as closed.
@@ -1776,21 +1776,21 @@ PROC_EXIT:
                                         PO_ErrMsg = "支払予定日から算出した支払締日が締切済期間にあるため、支払伝票を登録できません" & vbCrLf &
                                             "(" & .Cells(j, enmCol.SihskRm).Text.Trim _
                                             & "、支払先ｺｰﾄﾞ= " & .Cells(j, enmCol.SihskCd).Text.Trim _
-                                            & "、支払予定日＝" & DateUtils.Com06_DayFmt(chgYmd) & " )"
+                                            & "、支払予定日＝" & Com06.Com06_DayFmt(chgYmd) & " )"
                                         GoTo PROC_EXIT
                                     End If
                                 End If
                             End If
 
                             'FB作成する仕入先で振込金額がある場合は取引口座が必要
-                            If UserContext.gusrFK02_Sihsk.FB_FL = AppDefinitions.genmFbFl.Suru AndAlso
+                            If FK02.gusrFK02_Sihsk.FB_FL = FKDef.genmFbFl.Suru AndAlso
                                CDec(.Cells(j, enmCol.Furikomi).Value) <> 0 AndAlso
-                               UserContext.gusrFK02_Sihsk.KOZA_CD.Trim = "" Then
+                               FK02.gusrFK02_Sihsk.KOZA_CD.Trim = "" Then
 
                                 PO_ErrMsg = "FBを作成する仕入先で振込金額がある場合、仕入先登録で取引口座を指定する必要があります。" & vbCrLf &
                                             "(" & .Cells(j, enmCol.SihskRm).Text.Trim _
                                             & "、支払先ｺｰﾄﾞ= " & .Cells(j, enmCol.SihskCd).Text.Trim _
-                                            & "、支払予定日＝" & DateUtils.Com06_DayFmt(chgYmd) & " )"
+                                            & "、支払予定日＝" & Com06.Com06_DayFmt(chgYmd) & " )"
                                 GoTo PROC_EXIT
                             End If
 
@@ -1812,7 +1812,7 @@ PROC_EXIT:
                                 ' formatted back with Com06_DayFmt before matching against either
                                 ' date column.
                                 tgtRows = MDL_LS20_Main.SharedDataSet.Tables(k).Select("SIHSK_CD = '" & keyCd & "' " & _
-                                                                " AND (KAISYU_YMD1 = '" & DateUtils.Com06_DayFmt(tmpData.CollectionDate) & "' or KAISYU_YMD2 = '" & DateUtils.Com06_DayFmt(tmpData.CollectionDate) & "')")
+                                                                " AND (KAISYU_YMD1 = '" & Com06.Com06_DayFmt(tmpData.CollectionDate) & "' or KAISYU_YMD2 = '" & Com06.Com06_DayFmt(tmpData.CollectionDate) & "')")
                                 ' The first table with a match supplies the already-paid and
                                 ' unpaid amounts. When no table matches, those fields keep the
                                 ' values set by Initialize.
@@ -1833,7 +1833,7 @@ PROC_EXIT:
                             Next
 
 
-                            tmpData.sihaRec = UserContext.gusrFK02_Sihsk
+                            tmpData.sihaRec = FK02.gusrFK02_Sihsk
                             PO_sihaDenInfo.Add(tmpData)
 
                         End If

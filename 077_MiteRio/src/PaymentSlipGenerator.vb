@@ -2,7 +2,7 @@ Module PaymentSlipGenerator
     ''' <summary>
     ''' Reloaded at the start of every run and read by FK14_GetZeirit.
     ''' </summary>
-    Private m_KazeiAll() As TaxMaster.TaxRecord 'TaxMaster.FK14_SetKazeiInfoで取得
+    Private m_KazeiAll() As MDL_FK14.TaxRecord 'TaxMaster.FK14_SetKazeiInfoで取得
     ''' <summary>
     ''' Module-level, so it is cleared and refilled at the start of each MakeSirhaDenpyo call.
     ''' </summary>
@@ -36,7 +36,7 @@ Module PaymentSlipGenerator
         Public UTI_MIHA_KOGITTE As Decimal        '内消費税小切手消費税（未払残）
         Public UTI_MIHA_KOUFURI As Decimal       '内消費税口振消費税（未払残）
 
-        Public sihaRec As UserContext.gtypSirsk_Rec
+        Public sihaRec As FK02.gtypSirsk_Rec
 
 
         ''' <summary>
@@ -62,7 +62,7 @@ Module PaymentSlipGenerator
             UTI_MIHA_KOGITTE = 0
             UTI_MIHA_KOUFURI = 0
 
-            sihaRec = New UserContext.gtypSirsk_Rec
+            sihaRec = New FK02.gtypSirsk_Rec
 
             sihaRec.Initialize()
         End Sub
@@ -97,7 +97,7 @@ Module PaymentSlipGenerator
 
             ' Loads the tax table used for every rate lookup in this run. An empty table gets its
             ' own message, and other failures keep the message from the load.
-            W_Ret = TaxMaster.FK14_SetKazeiInfo(m_KazeiAll, PO_ErrMsg)
+            W_Ret = MDL_FK14.FK14_SetKazeiInfo(m_KazeiAll, PO_ErrMsg)
             If W_Ret <> C_NORMAL Then
                 If W_Ret = C_NOTFOUND Then
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & "（課税区分マスタのﾃﾞｰﾀが空です。）"
@@ -125,7 +125,7 @@ Module PaymentSlipGenerator
             Next
 
             '処理中画面表示
-            m_frmSyori = New ProcessingForm(PI_OwnerForm, True, {"支払ﾃﾞｰﾀ作成中"})
+            m_frmSyori = New FRM_COM09_001(PI_OwnerForm, True, {"支払ﾃﾞｰﾀ作成中"})
 
             ' All headers and details are built in memory before the transaction opens, so a
             ' failure here leaves the database untouched.
@@ -203,10 +203,10 @@ Module PaymentSlipGenerator
                     ' next line number.
                     Dim dpTes As Decimal = 0
                     '手数料入力区分による処理分け
-                    If PI_sihaDenInfo(I).sihaRec.TESUURYO_FL = AppDefinitions.genmTesuuryoFl.Senpou Then
+                    If PI_sihaDenInfo(I).sihaRec.TESUURYO_FL = FKDef.genmTesuuryoFl.Senpou Then
                         If W_DenkuCd = "310" Then '振込の場合
-                            If PI_sihaDenInfo(I).sihaRec.FB_FL = AppDefinitions.genmFbFl.Suru Then
-                                If PI_sihaDenInfo(I).sihaRec.FB_TESURYO_FL = AppDefinitions.genmFbTesuryoFl.Kotei Then
+                            If PI_sihaDenInfo(I).sihaRec.FB_FL = FKDef.genmFbFl.Suru Then
+                                If PI_sihaDenInfo(I).sihaRec.FB_TESURYO_FL = FKDef.genmFbTesuryoFl.Kotei Then
                                     'FB手数料区分が固定の場合は、固定した額を適用
                                     dpTes = PI_sihaDenInfo(I).sihaRec.FB_TESURYO
                                 Else
@@ -240,13 +240,13 @@ Module PaymentSlipGenerator
                                         ' FB_TAKO_FL picks one of the four fees, and the filing
                                         ' method decides between the two other-bank fees.
                                         Select Case PI_sihaDenInfo(I).sihaRec.FB_TAKO_FL
-                                            Case AppDefinitions.genmFbTakoFl.DokoDoten '同行同店手数料（YR_Tesuryo1）
+                                            Case FKDef.genmFbTakoFl.DokoDoten '同行同店手数料（YR_Tesuryo1）
                                                 dpTes = YR_Tesuryo1
-                                            Case AppDefinitions.genmFbTakoFl.DokoTaten '同行他店手数料（YR_Tesuryo2）
+                                            Case FKDef.genmFbTakoFl.DokoTaten '同行他店手数料（YR_Tesuryo2）
                                                 dpTes = YR_Tesuryo2
                                             Case Else
                                                 '他行手数料（YR_Tesuryo3、YR_Tesuryo4）
-                                                If PI_sihaDenInfo(I).sihaRec.FB_FURI_HOU_FL = AppDefinitions.genmFbFuriHouFl.Bunsyo Then
+                                                If PI_sihaDenInfo(I).sihaRec.FB_FURI_HOU_FL = FKDef.genmFbFuriHouFl.Bunsyo Then
                                                     dpTes = YR_Tesuryo3
                                                 Else
                                                     dpTes = YR_Tesuryo4
@@ -357,7 +357,7 @@ Module PaymentSlipGenerator
     '''         <para>-150  : 再度処理実行指示</para>
     '''         <para>-100  : 再度処理実行指示</para>
     '''         <para>その他：異常終了</para></returns>
-    Private Function InsertShaDataFromList(ByRef PI_frmSyori As ProcessingForm,
+    Private Function InsertShaDataFromList(ByRef PI_frmSyori As FRM_COM09_001,
                                 ByRef PO_ErrMsg As String,
                                 ByRef PO_SaiWrnMsg As String) As Integer
         Dim R_Ret As Integer = C_ERROR
@@ -516,10 +516,10 @@ Module PaymentSlipGenerator
                 PO_HdStruct.TAN_CD = PI_SihaInfo.sihaRec.EIG_TNT_CD '仕入先マスタの営業担当者をセット
             End If
             '使用区分によらず全件から担当者を取得
-            Call UserContext.FK02_Search_Tanto(PO_HdStruct.TAN_CD, False, UserContext.UsageKind.SiyoAll, "", "")
+            Call FK02.FK02_Search_Tanto(PO_HdStruct.TAN_CD, False, FK02.UsageKind.SiyoAll, "", "")
 
-            PO_HdStruct.BUKA_CD = UserContext.gusrFK02_Tanto.BUKA_CD '担当者から取得した部課コード
-            PO_HdStruct.JIGYOU_CD = UserContext.gusrFK02_Tanto.JIGYOU_CD '担当者から取得した事業コード
+            PO_HdStruct.BUKA_CD = FK02.gusrFK02_Tanto.BUKA_CD '担当者から取得した部課コード
+            PO_HdStruct.JIGYOU_CD = FK02.gusrFK02_Tanto.JIGYOU_CD '担当者から取得した事業コード
 
             Dim prmSHIME_YMD As String = "" '取得した締年月日
 
@@ -892,7 +892,7 @@ Module PaymentSlipGenerator
 
 
         Dim RS_State As Integer = C_ERROR
-        Dim R_Err As CommonDefinitions.Com01Err
+        Dim R_Err As Com01Def.Com01Err
         Dim R_SBStr As New System.Text.StringBuilder
         Dim R_dsRd As DataSet = Nothing
 
@@ -931,7 +931,7 @@ Module PaymentSlipGenerator
             If R_Err <> C_NORMAL Then
                 ' Inv from the adapter is reported as not-found with no message. Any other failure
                 ' sets a read-error message.
-                If R_Err = CommonDefinitions.Com01Err.Inv Then
+                If R_Err = Com01Def.Com01Err.Inv Then
                     RS_State = C_NOTFOUND
                 Else
                     PO_ErrMsg = "振込料マスタの読み込みに失敗しました。"

@@ -7,7 +7,7 @@ Option Explicit On
 Public Class CLS_M09_HinInsatu
     Private Const C_CLASS_NAME As String = "CLS_M09_001"
 
-    Public Db As DbAccess
+    Public Db As Com01
 
     ''<summary>データ種が得意先かどうか</summary>
     Private m_IsToksk As Boolean
@@ -78,7 +78,7 @@ Public Class CLS_M09_HinInsatu
     ''' <param name="PI_Com01">共通クラス</param>
     ''' <param name="PI_TaisyoIsToksk">データ種 True:得意先 False:仕入先</param>
     ''' <remarks></remarks>
-    Sub New(ByRef PI_Com01 As DbAccess, _
+    Sub New(ByRef PI_Com01 As Com01, _
             ByVal PI_TaisyoIsToksk As Boolean)
         ' A missing DbAccess is rejected here so later calls can use Db without checking it.
         If PI_Com01 Is Nothing Then
@@ -110,7 +110,7 @@ Public Class CLS_M09_HinInsatu
                                  ByRef PO_ErrMsg As String, _
                                  Optional ByVal PI_Sort As enmSort = enmSort.HinCd) As Integer
         Const THIS_METHOD_NAME As String = "GetHinInsatu"
-        Dim RS As DbResults.Com01Err
+        Dim RS As Com01Def.Com01Err
         Dim SqlTxt As String
 
         ' -255 is the generic failure. Every Exit Function before a later assignment returns it,
@@ -134,7 +134,7 @@ Public Class CLS_M09_HinInsatu
                 Exit Function
             End If
             ' Inv is treated as "no rows" and reported as 15 rather than as an error.
-            If RS = DbResults.Com01Err.Inv Then
+            If RS = Com01Def.Com01Err.Inv Then
                 '見つからない
                 GetHinInsatu = 15
                 Exit Function
@@ -170,7 +170,7 @@ Public Class CLS_M09_HinInsatu
                                  ByRef PO_ErrMsg As String, _
                                  Optional ByVal PI_Sort As enmSort = enmSort.HinCd) As Integer
         Const THIS_METHOD_NAME As String = "GetHinInsatu(List)"
-        Dim RS As DbResults.Com01Err
+        Dim RS As Com01Def.Com01Err
         Dim SqlTxt As String
 
         Dim DS As System.Data.DataSet = Nothing
@@ -197,7 +197,7 @@ Public Class CLS_M09_HinInsatu
                 PO_ErrMsg = "印刷用商品コードマスタの読み込みに失敗しました。"
                 Exit Function
             End If
-            If RS = DbResults.Com01Err.Inv Then
+            If RS = Com01Def.Com01Err.Inv Then
                 '見つからない
                 GetHinInsatu = 15
                 DS.Dispose()
@@ -316,9 +316,9 @@ Public Class CLS_M09_HinInsatu
             SB.AppendLine(" HN.HIN_CD = M.HIN_CD AND ")
             ' The optional partner condition above ends with AND, so this condition must stay last
             ' in the ON clause.
-            SB.AppendLine(" M.KAISYA_CD  = '" & AppSession.gstrKaiCd & "'")
+            SB.AppendLine(" M.KAISYA_CD  = '" & FK01.gstrKaiCd & "'")
             SB.AppendLine(" LEFT JOIN M32_TOKSK AS TK ON ")
-            SB.AppendLine(" TK.TOKSK_CD = M.TOKSK_CD AND TK.KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            SB.AppendLine(" TK.TOKSK_CD = M.TOKSK_CD AND TK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         Else
             If PI_NeedAllHin = False Then
                 SB.AppendLine(" INNER JOIN M10_SIRSK_HIN_INSATU AS M ON ")
@@ -329,9 +329,9 @@ Public Class CLS_M09_HinInsatu
                 SB.AppendLine(" M.SIRSK_CD = '" & Replace(PI_TokskCd, "'", "''") & "' AND ")
             End If
             SB.AppendLine(" HN.HIN_CD = M.HIN_CD AND ")
-            SB.AppendLine(" M.KAISYA_CD  = '" & AppSession.gstrKaiCd & "'")
+            SB.AppendLine(" M.KAISYA_CD  = '" & FK01.gstrKaiCd & "'")
             SB.AppendLine(" LEFT JOIN M42_SIRSK AS SK ON ")
-            SB.AppendLine(" SK.SIRSK_CD = M.SIRSK_CD AND SK.KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+            SB.AppendLine(" SK.SIRSK_CD = M.SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         End If
         SB.AppendLine(" WHERE ")
         ' Bounds compare as strings and both ends are inclusive, so the order is lexical: '100'
@@ -344,7 +344,7 @@ Public Class CLS_M09_HinInsatu
             SB.AppendLine(" HN.HIN_CD <= '" & Replace(PI_HinCdTo, "'", "''") & "' AND ")
         End If
         ' Must stay the last WHERE condition, because both range conditions above end with AND.
-        SB.AppendLine(" HN.KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+        SB.AppendLine(" HN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         ' With the LEFT JOIN, products lacking a print row have a NULL partner code and sort
         ' first, since SQL Server orders NULL lowest in ascending order.
         If PI_Sort = enmSort.HinCd Then
@@ -375,7 +375,7 @@ Public Class CLS_M09_HinInsatu
     Public Function FncInsert(ByRef PI_Struct As gtypHinInsatu, _
                               ByRef PI_CanCommit As Boolean, _
                               ByRef PO_ErrMsg As String) As Integer
-        Dim RSCom As DbResults.Com01Err
+        Dim RSCom As Com01Def.Com01Err
         Dim InTrans As Boolean = False
         Const THIS_METHOD_NAME As String = "FncInsert"
         Dim ReSQL As New System.Text.StringBuilder
@@ -389,7 +389,7 @@ Public Class CLS_M09_HinInsatu
             If PI_CanCommit Then
                 '開始
                 RSCom = Db.BeginTrans()
-                If RSCom <> DbResults.Com01Err.Ok Then
+                If RSCom <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -409,16 +409,16 @@ Public Class CLS_M09_HinInsatu
                 ReSQL.AppendLine(" MNT_YMD,")
                 ReSQL.AppendLine(" INPMAN ")
                 ReSQL.AppendLine(") VALUES (")
-                ReSQL.AppendLine("'" & AppSession.gstrKaiCd & "', ")
+                ReSQL.AppendLine("'" & FK01.gstrKaiCd & "', ")
                 ReSQL.AppendLine("'" & Replace(PI_Struct.TOKSK_CD, "'", "''") & "', ")
                 ReSQL.AppendLine("'" & Replace(PI_Struct.HIN_CD, "'", "''") & "', ")
-                ReSQL.AppendLine("'" & SqlText.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
-                ReSQL.AppendLine(" N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
-                ReSQL.AppendLine(" N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
+                ReSQL.AppendLine("'" & Com06.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
+                ReSQL.AppendLine(" N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
+                ReSQL.AppendLine(" N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
                 ' Both dates come from server time. Any TRK_YMD or MNT_YMD in the struct is
                 ' ignored.
-                ReSQL.AppendLine("'" & AppSession.gcnnMain.GetSvrTime(False) & "',")
-                ReSQL.AppendLine("'" & AppSession.gcnnMain.GetSvrTime(False) & "',")
+                ReSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "',")
+                ReSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "',")
                 ReSQL.AppendLine("'" & Replace(PI_Struct.INPMAN, "'", "''") & "' ")
                 ReSQL.AppendLine(") ")
             Else
@@ -433,27 +433,27 @@ Public Class CLS_M09_HinInsatu
                 ReSQL.AppendLine(" MNT_YMD,")
                 ReSQL.AppendLine(" INPMAN ")
                 ReSQL.AppendLine(") VALUES (")
-                ReSQL.AppendLine("'" & AppSession.gstrKaiCd & "', ")
+                ReSQL.AppendLine("'" & FK01.gstrKaiCd & "', ")
                 ReSQL.AppendLine("'" & Replace(PI_Struct.TOKSK_CD, "'", "''") & "', ")
                 ReSQL.AppendLine("'" & Replace(PI_Struct.HIN_CD, "'", "''") & "', ")
-                ReSQL.AppendLine("'" & SqlText.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
-                ReSQL.AppendLine(" N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
-                ReSQL.AppendLine(" N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
-                ReSQL.AppendLine("'" & AppSession.gcnnMain.GetSvrTime(False) & "',")
-                ReSQL.AppendLine("'" & AppSession.gcnnMain.GetSvrTime(False) & "',")
+                ReSQL.AppendLine("'" & Com06.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
+                ReSQL.AppendLine(" N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
+                ReSQL.AppendLine(" N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
+                ReSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "',")
+                ReSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "',")
                 ReSQL.AppendLine("'" & Replace(PI_Struct.INPMAN, "'", "''") & "' ")
                 ReSQL.AppendLine(") ")
             End If
             RSCom = Db.RunSql(ReSQL.ToString, 0)
             Select Case RSCom
                 ' PrKeyErr means a row with the same primary key already exists.
-                Case DbResults.Com01Err.PrKeyErr '既に存在しているとき
+                Case Com01Def.Com01Err.PrKeyErr '既に存在しているとき
                     PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     Exit Function
-                Case DbResults.Com01Err.LockErr 'ロックエラー発生時
+                Case Com01Def.Com01Err.LockErr 'ロックエラー発生時
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     Exit Function
-                Case DbResults.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '追加成功
                 Case Else 'その他のエラー発生時
                     PO_ErrMsg = "マスタの追加に失敗しました。"
@@ -505,7 +505,7 @@ Public Class CLS_M09_HinInsatu
     Public Function FncUpdate(ByRef PI_Struct As gtypHinInsatu, _
                               ByRef PI_CanCommit As Boolean, _
                               ByRef PO_ErrMsg As String) As Integer
-        Dim RSCom As DbResults.Com01Err
+        Dim RSCom As Com01Def.Com01Err
         Dim InTrans As Boolean = False
         Const THIS_METHOD_NAME As String = "FncUpdate"
         Dim ReSQL As New System.Text.StringBuilder
@@ -516,7 +516,7 @@ Public Class CLS_M09_HinInsatu
             If PI_CanCommit Then
                 '開始
                 RSCom = Db.BeginTrans()
-                If RSCom <> DbResults.Com01Err.Ok Then
+                If RSCom <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -535,10 +535,10 @@ Public Class CLS_M09_HinInsatu
             ReSQL.Length = 0
             If Me.orgIsToksk = True Then
                 ReSQL.AppendLine("UPDATE M09_TOKSK_HIN_INSATU SET ")
-                ReSQL.AppendLine(" OUTHIN_CD = '" & SqlText.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
-                ReSQL.AppendLine(" HIN_NM =  N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
-                ReSQL.AppendLine(" HIN_NM2 =  N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
-                ReSQL.AppendLine(" MNT_YMD = '" & AppSession.gcnnMain.GetSvrTime(False) & "',")
+                ReSQL.AppendLine(" OUTHIN_CD = '" & Com06.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
+                ReSQL.AppendLine(" HIN_NM =  N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
+                ReSQL.AppendLine(" HIN_NM2 =  N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
+                ReSQL.AppendLine(" MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',")
                 ReSQL.AppendLine(" INPMAN = '" & Replace(PI_Struct.INPMAN, "'", "''") & "', ")
                 ' Incrementing CNTER makes any earlier read stale. After a successful update the
                 ' caller's PI_Struct.CNTER is one behind the row, so reread it before updating
@@ -547,27 +547,27 @@ Public Class CLS_M09_HinInsatu
                 ReSQL.AppendLine("WHERE ")
                 ReSQL.AppendLine(" TOKSK_CD = '" & Replace(PI_Struct.TOKSK_CD, "'", "''") & "' AND ")
                 ReSQL.AppendLine(" HIN_CD = '" & Replace(PI_Struct.HIN_CD, "'", "''") & "' AND ")
-                ReSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+                ReSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             Else
                 ReSQL.AppendLine("UPDATE M10_SIRSK_HIN_INSATU SET ")
-                ReSQL.AppendLine(" OUTHIN_CD = '" & SqlText.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
-                ReSQL.AppendLine(" HIN_NM =  N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
-                ReSQL.AppendLine(" HIN_NM2 =  N'" & SqlText.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
-                ReSQL.AppendLine(" MNT_YMD = '" & AppSession.gcnnMain.GetSvrTime(False) & "',")
+                ReSQL.AppendLine(" OUTHIN_CD = '" & Com06.Com06_ForSql(PI_Struct.OUTHIN_CD, False) & "', ")
+                ReSQL.AppendLine(" HIN_NM =  N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM, False) & "', ")
+                ReSQL.AppendLine(" HIN_NM2 =  N'" & Com06.Com06_ForSql(PI_Struct.HIN_NM2, False) & "', ")
+                ReSQL.AppendLine(" MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',")
                 ReSQL.AppendLine(" INPMAN = '" & Replace(PI_Struct.INPMAN, "'", "''") & "', ")
                 ReSQL.AppendLine(" CNTER = (CNTER + 1) ")
                 ReSQL.AppendLine("WHERE ")
                 ReSQL.AppendLine(" SIRSK_CD = '" & Replace(PI_Struct.TOKSK_CD, "'", "''") & "' AND ")
                 ReSQL.AppendLine(" HIN_CD = '" & Replace(PI_Struct.HIN_CD, "'", "''") & "' AND ")
-                ReSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "' ")
+                ReSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             End If
             Dim LC_Cnt As Integer
             RSCom = Db.RunSql(ReSQL.ToString, LC_Cnt)
             Select Case RSCom
-                Case DbResults.Com01Err.LockErr 'ロックエラー発生時
+                Case Com01Def.Com01Err.LockErr 'ロックエラー発生時
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                     Exit Function
-                Case DbResults.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' Exactly one row is expected for the key. Zero rows fails with -255 and the
                     ' message below.
                     If LC_Cnt <> 1 Then
@@ -622,7 +622,7 @@ Public Class CLS_M09_HinInsatu
     Public Function FncDelete(ByRef PI_Struct As gtypHinInsatu, _
                               ByRef PI_CanCommit As Boolean, _
                               ByRef PO_ErrMsg As String) As Integer
-        Dim RSCom As DbResults.Com01Err
+        Dim RSCom As Com01Def.Com01Err
         Dim InTrans As Boolean = False
         Const THIS_METHOD_NAME As String = "FncDelete"
         Dim SQL As String
@@ -633,7 +633,7 @@ Public Class CLS_M09_HinInsatu
             If PI_CanCommit Then
                 '開始
                 RSCom = Db.BeginTrans()
-                If RSCom <> DbResults.Com01Err.Ok Then
+                If RSCom <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -658,17 +658,17 @@ Public Class CLS_M09_HinInsatu
                 SQL = SQL & " SIRSK_CD = '" & Replace(PI_Struct.TOKSK_CD, "'", "''") & "' AND "
             End If
             SQL = SQL & " HIN_CD = '" & Replace(PI_Struct.HIN_CD, "'", "''") & "' AND "
-            SQL = SQL & " KAISYA_CD = '" & AppSession.gstrKaiCd & "' "
+            SQL = SQL & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ' The deleted row count is not requested, so deleting zero rows still counts as
             ' success.
             RSCom = Db.RunSql(SQL, 0)
             Select Case RSCom
-                Case DbResults.Com01Err.LockErr 'ロックエラー発生時
+                Case Com01Def.Com01Err.LockErr 'ロックエラー発生時
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                     Exit Function
 
-                Case DbResults.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '成功
 
                 Case Else 'その他のエラー発生時
@@ -725,7 +725,7 @@ Public Class CLS_M09_HinInsatu
         ' a transaction the lock ends with the statement. This method only checks and locks; it
         ' never writes.
         Const THIS_METHOD_NAME As String = "FncLockMyRec"
-        Dim RSCom As DbResults.Com01Err
+        Dim RSCom As Com01Def.Com01Err
         Dim SqlTxt As String
         Dim DS As System.Data.DataSet = Nothing
         FncLockMyRec = -255 '戻り値
@@ -748,19 +748,19 @@ Public Class CLS_M09_HinInsatu
             If PI_HinCd <> "" Then
                 SqlTxt = SqlTxt & " HIN_CD = '" & Replace(PI_HinCd, "'", "''") & "' AND "
             End If
-            SqlTxt = SqlTxt & " KAISYA_CD = '" & AppSession.gstrKaiCd & "' "
+            SqlTxt = SqlTxt & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             DS = New System.Data.DataSet
             RSCom = Db.ExecuteAdapter(SqlTxt, DS, "")
             ' A lock timeout or conflict returns -255, which callers can tell apart from -100 and
             ' -150.
-            If RSCom = DbResults.Com01Err.LockErr Then
+            If RSCom = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                 Exit Function
             End If
 
             Select Case RSCom
-                Case DbResults.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' The counter is compared against the first returned row only. The check means
                     ' something only when a single product is given. -1 skips it.
                     If PI_OldCnter <> -1 Then
@@ -772,7 +772,7 @@ Public Class CLS_M09_HinInsatu
                     End If
                 ' No matching rows gives -150. FncAllCopy reads this as an empty partner rather
                 ' than an error.
-                Case DbResults.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"
                     FncLockMyRec = -150
                     Exit Function
@@ -824,7 +824,7 @@ Public Class CLS_M09_HinInsatu
             PO_ErrMsg = ""
 
 
-            If Db.BeginTrans() <> DbResults.Com01Err.Ok Then
+            If Db.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -866,14 +866,14 @@ Public Class CLS_M09_HinInsatu
             If Me.orgIsToksk Then
                 ReSQL.AppendLine("DELETE FROM M09_TOKSK_HIN_INSATU WHERE ")
                 ReSQL.AppendLine(" TOKSK_CD = '" & Replace(PI_CdSaki, "'", "''") & "' AND ")
-                ReSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+                ReSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             Else
                 ReSQL.AppendLine("DELETE FROM M10_SIRSK_HIN_INSATU WHERE ")
                 ReSQL.AppendLine(" SIRSK_CD = '" & Replace(PI_CdSaki, "'", "''") & "' AND ")
-                ReSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+                ReSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             End If
             Ret = 0
-            If Db.RunSql(ReSQL.ToString, Ret) <> DbResults.Com01Err.Ok Then
+            If Db.RunSql(ReSQL.ToString, Ret) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "複写先データの削除に失敗しました"
                 Exit Function
             End If
@@ -902,15 +902,15 @@ Public Class CLS_M09_HinInsatu
             ReSQL.AppendLine(" SELECT ")
             ' Copied rows get fresh registration and maintenance times and the session's
             ' gstrInpMan instead of the source INPMAN. CNTER is not copied.
-            ReSQL.AppendLine("'" & AppSession.gstrKaiCd & "', ")
+            ReSQL.AppendLine("'" & FK01.gstrKaiCd & "', ")
             ReSQL.AppendLine("'" & Replace(PI_CdSaki, "'", "''") & "', ")
             ReSQL.AppendLine("  HIN_CD, ")
             ReSQL.AppendLine("  OUTHIN_CD, ")
             ReSQL.AppendLine("  HIN_NM, ")
             ReSQL.AppendLine("  HIN_NM2, ")
-            ReSQL.AppendLine("'" & AppSession.gcnnMain.GetSvrTime(False) & "',")
-            ReSQL.AppendLine("'" & AppSession.gcnnMain.GetSvrTime(False) & "',")
-            ReSQL.AppendLine("'" & AppSession.gstrInpMan & "' ")
+            ReSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "',")
+            ReSQL.AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "',")
+            ReSQL.AppendLine("'" & FK01.gstrInpMan & "' ")
             If Me.orgIsToksk Then
                 ReSQL.AppendLine(" FROM M09_TOKSK_HIN_INSATU WHERE ")
                 ReSQL.AppendLine(" TOKSK_CD = '" & Replace(PI_CdMoto, "'", "''") & "' AND ")
@@ -918,10 +918,10 @@ Public Class CLS_M09_HinInsatu
                 ReSQL.AppendLine(" FROM M10_SIRSK_HIN_INSATU WHERE ")
                 ReSQL.AppendLine(" SIRSK_CD = '" & Replace(PI_CdMoto, "'", "''") & "' AND ")
             End If
-            ReSQL.AppendLine(" KAISYA_CD = '" & AppSession.gstrKaiCd & "'")
+            ReSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "'")
 
             Ret = 0
-            If Db.RunSql(ReSQL.ToString, Ret) <> DbResults.Com01Err.Ok Then
+            If Db.RunSql(ReSQL.ToString, Ret) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "複写先データの追加に失敗しました"
                 Exit Function
             End If

@@ -1661,15 +1661,15 @@ Public Class FRM_M09_001
 
                 Select Case HinInsatu.KousinSiji
                     Case MasterDefs.defKousin.Del
-                        AppSession.FK01_WriteOpeLog("更新", "削除, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
+                        FK01.FK01_WriteOpeLog("更新", "削除, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
                         If m_clsHinInsatu.FncDelete(HinInsatu, False, PO_ErrMsg) <> 0 Then Exit Function
 
                     Case MasterDefs.defKousin.Add
-                        AppSession.FK01_WriteOpeLog("更新", "追加, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
+                        FK01.FK01_WriteOpeLog("更新", "追加, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
                         If m_clsHinInsatu.FncInsert(HinInsatu, False, PO_ErrMsg) <> 0 Then Exit Function
 
                     Case MasterDefs.defKousin.Upd
-                        AppSession.FK01_WriteOpeLog("更新", "更新, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
+                        FK01.FK01_WriteOpeLog("更新", "更新, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
                         If m_clsHinInsatu.FncUpdate(HinInsatu, False, PO_ErrMsg) <> 0 Then Exit Function
 
                 End Select

@@ -64,7 +64,7 @@ Public Class FRM_M09_003
 
             ' The log entry is written before any check, so rejected and cancelled attempts are
             ' logged too.
-            AppSession.FK01_WriteOpeLog("複写", "複写元: " & Me.txtCdMoto.Text & " " & Me.lblRmMoto.Text & ", 複写先: " & Me.txtCdSaki.Text & " " & Me.lblRmSaki.Text)
+            FK01.FK01_WriteOpeLog("複写", "複写元: " & Me.txtCdMoto.Text & " " & Me.lblRmMoto.Text & ", 複写先: " & Me.txtCdSaki.Text & " " & Me.lblRmSaki.Text)
 
             '「複写元」コード未入力チェック
             If Me.txtCdMoto.Text = "" Then

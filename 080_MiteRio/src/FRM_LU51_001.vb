@@ -24,19 +24,19 @@ Partial Public Class FRM_LU51_001
     ''' Each function ID is declared beside its executable file name, so change the two as a pair.
     ''' </summary>
     Private Const C_JYU_PGID As String = "D06"      '機能ID
-    Private Const C_JYU_EXENAME As String = "SeldaFen_D06.exe"  '実行ファイル名
+    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"  '実行ファイル名
 
     Private Const C_URI_PGID As String = "D11"      '機能ID
-    Private Const C_URI_EXENAME As String = "SeldaFen_D11.exe"  '実行ファイル名
+    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"  '実行ファイル名
 
     Private Const C_SIR_PGID As String = "D31"      '機能ID
-    Private Const C_SIR_EXENAME As String = "SeldaFen_D31.exe"  '実行ファイル名
+    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"  '実行ファイル名
 
     Private Const C_NSK_PGID As String = "D41"      '機能ID
-    Private Const C_NSK_EXENAME As String = "SeldaFen_D41.exe"  '実行ファイル名
+    Private Const C_NSK_EXENAME As String = "FkHb_D41.exe"  '実行ファイル名
 
     Private Const C_PRD_PGID As String = "D61"      '機能ID
-    Private Const C_PRD_EXENAME As String = "SeldaFen_D61.exe"  '実行ファイル名
+    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"  '実行ファイル名
 
     ''' <summary>
     ''' Excel allows at most 31 characters in a sheet name, so keep these names within that limit.
@@ -64,7 +64,7 @@ Partial Public Class FRM_LU51_001
 
 
     ' 変換マクロ関連
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm" '変換用マクロファイル名称
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm" '変換用マクロファイル名称
     ''' <summary>
     ''' This name must match a procedure in the workbook named above, so renaming only one side
     ''' breaks the conversion.

@@ -809,7 +809,7 @@ ExitPoint:
                     SubWin = ""
                     ChidDirNm = ""
                     nRtn = FK01_FncEntry_PGID(C_URIINP_PGID, SubWin, ChidDirNm, strErrMsg, False)
-                    If nRtn <> Com01Def.Com01Err.Rtn Then
+                    If nRtn <> Com01Def.Com01Err.Ok Then
                         If nRtn > 0 Then
                             strErrMsg = "他の端末で 『" & ChidDirNm & "』 が起動されているため、" & vbCrLf & "この端末で 『売上入力』 を起動することはできません。"
                         End If
@@ -830,7 +830,7 @@ ExitPoint:
                         System.Threading.Thread.Sleep(1000 \ 10)
 
                         nRtn = ReadPgHandle(C_URIINP_PGID, strErrMsg)
-                        If nRtn = Com01Def.Com01Err.Rtn Then
+                        If nRtn = Com01Def.Com01Err.Ok Then
                             Exit Do
                         ElseIf nRtn = Com01Def.Com01Err.Inv Then
                             SleepCnt = SleepCnt + 1
@@ -857,7 +857,7 @@ ExitPoint:
                     SubWin = ""
                     ChidDirNm = ""
                     nRtn = FK01_FncEntry_PGID(C_SIRINP_PGID, SubWin, ChidDirNm, strErrMsg, False)
-                    If nRtn <> Com01Def.Com01Err.Rtn Then
+                    If nRtn <> Com01Def.Com01Err.Ok Then
                         If nRtn > 0 Then
                             strErrMsg = "他の端末で 『" & ChidDirNm & "』 が起動されているため、" & vbCrLf & "この端末で 『仕入入力』 を起動することはできません。"
                         End If
@@ -875,7 +875,7 @@ ExitPoint:
                         System.Threading.Thread.Sleep(1000 \ 10)
 
                         nRtn = ReadPgHandle(C_SIRINP_PGID, strErrMsg)
-                        If nRtn = Com01Def.Com01Err.Rtn Then
+                        If nRtn = Com01Def.Com01Err.Ok Then
                             Exit Do
                         ElseIf nRtn = Com01Def.Com01Err.Inv Then
                             SleepCnt = SleepCnt + 1
@@ -902,7 +902,7 @@ ExitPoint:
                     SubWin = ""
                     ChidDirNm = ""
                     nRtn = FK01_FncEntry_PGID(C_NSKINP_PGID, SubWin, ChidDirNm, strErrMsg, False)
-                    If nRtn <> Com01Def.Com01Err.Rtn Then
+                    If nRtn <> Com01Def.Com01Err.Ok Then
                         If nRtn > 0 Then
                             strErrMsg = "他の端末で 『" & ChidDirNm & "』 が起動されているため、" & vbCrLf & "この端末で 『入出庫入力』 を起動することはできません。"
                         End If
@@ -920,7 +920,7 @@ ExitPoint:
                         System.Threading.Thread.Sleep(1000 \ 10)
 
                         nRtn = ReadPgHandle(C_NSKINP_PGID, strErrMsg)
-                        If nRtn = Com01Def.Com01Err.Rtn Then
+                        If nRtn = Com01Def.Com01Err.Ok Then
                             Exit Do
                         ElseIf nRtn = Com01Def.Com01Err.Inv Then
                             SleepCnt = SleepCnt + 1
@@ -947,7 +947,7 @@ ExitPoint:
                     SubWin = ""
                     ChidDirNm = ""
                     nRtn = FK01_FncEntry_PGID(C_PRDINP_PGID, SubWin, ChidDirNm, strErrMsg, False)
-                    If nRtn <> Com01Def.Com01Err.Rtn Then
+                    If nRtn <> Com01Def.Com01Err.Ok Then
                         If nRtn > 0 Then
                             strErrMsg = "他の端末で 『" & ChidDirNm & "』 が起動されているため、" & vbCrLf & "この端末で 『生産入力』 を起動することはできません。"
                         End If
@@ -965,7 +965,7 @@ ExitPoint:
                         System.Threading.Thread.Sleep(1000 \ 10)
 
                         nRtn = ReadPgHandle(C_PRDINP_PGID, strErrMsg)
-                        If nRtn = Com01Def.Com01Err.Rtn Then
+                        If nRtn = Com01Def.Com01Err.Ok Then
                             Exit Do
                         ElseIf nRtn = Com01Def.Com01Err.Inv Then
                             SleepCnt = SleepCnt + 1

@@ -114,7 +114,7 @@ Module BalanceQuery
 
                 dsT = New DataSet
                 Select Case gcnnMain.ExecuteAdapter(strSql.ToString, dsT)
-                    Case Com01Def.Com01Err.Suc
+                    Case Com01Def.Com01Err.Ok
                     Case Com01Def.Com01Err.Inv
                         '該当データなし
                         LoadCompany = 15
@@ -237,7 +237,7 @@ Module BalanceQuery
                 '***************************************************
                 '* データ取得
                 '***************************************************
-                If gcnnMain.ExecuteAdapter(.ToString, PO_ds) < Com01Def.Com01Err.Suc Then
+                If gcnnMain.ExecuteAdapter(.ToString, PO_ds) < Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "残高データの取得に失敗しました。"
                     Exit Function
                 End If

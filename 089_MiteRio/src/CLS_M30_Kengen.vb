@@ -8,7 +8,7 @@ Imports System.Text
 Public Class CLS_M30_Kengen
     ''' <summary>クラス名定数。</summary>
     Private Const C_CLASS_NAME As String = "CLS_M30_001"
-    Private m_Com01 As DbAccess
+    Private m_Com01 As Com01
 
     ''' <summary>
     ''' 当クラスで使用する画面表示用プロパティを定義するための構造体
@@ -74,7 +74,7 @@ Public Class CLS_M30_Kengen
     ''' </summary>
     ''' <param name="PI_Com01">当プロジェクトで使用するDbAccessクラスのインスタンスを設定する</param>
     ''' <remarks></remarks>
-    Public Sub New(ByRef PI_Com01 As DbAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         ' Every method uses m_Com01 without a Nothing check, so Nothing is rejected here.
         If PI_Com01 Is Nothing Then Throw New Exception("CLS_M30_001初期化エラー  PI_Com01がNothingです")
         Me.m_Com01 = PI_Com01
@@ -114,7 +114,7 @@ Public Class CLS_M30_Kengen
             End If
             '20140806 ORB1-532沖縄対応 追加-----------------------------------------------------------------------------------------------------------------------------------------------START
             '権限が無い場合はSQL最安初期作成
-            If lngDtSyokenCnt = CInt(DbAccessDef.Com01Err.Inv) Then
+            If lngDtSyokenCnt = CInt(Com01Def.Com01Err.Inv) Then
                 ' With no permission rows the query is built with an empty staff code; TAN_CD of
                 ' each result is still set to PI_TanCd below.
                 strSql = Me.FncMakeSqlRead(PI_BunruiNo, "")
@@ -124,15 +124,15 @@ Public Class CLS_M30_Kengen
             '20140806 ORB1-532沖縄対応 追加-----------------------------------------------------------------------------------------------------------------------------------------------E N D 
 
             dstKengen = New DataSet
-            Dim err As DbAccessDef.Com01Err
+            Dim err As Com01Def.Com01Err
             err = m_Com01.ExecuteAdapter(strSql, dstKengen, "")
             ' Negative codes are failures; Inv means no active program in this category and is
             ' returned with PO_DataList empty.
             If err < 0 Then
                 PO_ErrMsg = "担当者権限マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf err = DbAccessDef.Com01Err.Inv Then
-                lngResult = CInt(DbAccessDef.Com01Err.Inv)
+            ElseIf err = Com01Def.Com01Err.Inv Then
+                lngResult = CInt(Com01Def.Com01Err.Inv)
                 dstKengen.Dispose()
                 dstKengen = Nothing
                 Exit Try
@@ -154,7 +154,7 @@ Public Class CLS_M30_Kengen
                 ' PermissionRules check get an entry, so a SubItem index is not a fixed bit; read
                 ' each entry's own KYOKA_KBN. Example: KYOKA_KBN 10 (2 + 8) turns on run and edit
                 ' and leaves the rest off.
-                If PermissionRules.FK01_Kengen_CanExecute(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanExecute(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 2   '  As Integer '    '許可区分
                     ' A single-bit test; bits not listed above are never read here.
@@ -163,7 +163,7 @@ Public Class CLS_M30_Kengen
                     End If
                     typKengen.SubItem.Add(typSubKengen)
                 End If
-                If PermissionRules.FK01_Kengen_CanAdd(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanAdd(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 4   '  As Integer '    '許可区分
                     If (typSubKengen.KYOKA_KBN And typKengen.KYOKA_KBN) > 0 Then
@@ -171,7 +171,7 @@ Public Class CLS_M30_Kengen
                     End If
                     typKengen.SubItem.Add(typSubKengen)
                 End If
-                If PermissionRules.FK01_Kengen_CanEdit(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanEdit(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 8  '  As Integer '    '許可区分
                     If (typSubKengen.KYOKA_KBN And typKengen.KYOKA_KBN) > 0 Then
@@ -179,7 +179,7 @@ Public Class CLS_M30_Kengen
                     End If
                     typKengen.SubItem.Add(typSubKengen)
                 End If
-                If PermissionRules.FK01_Kengen_CanDelete(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanDelete(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 16 '  As Integer '    '許可区分
                     If (typSubKengen.KYOKA_KBN And typKengen.KYOKA_KBN) > 0 Then
@@ -187,7 +187,7 @@ Public Class CLS_M30_Kengen
                     End If
                     typKengen.SubItem.Add(typSubKengen)
                 End If
-                If PermissionRules.FK01_Kengen_CanExport(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanExport(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 32 '  As Integer '    '許可区分
                     If (typSubKengen.KYOKA_KBN And typKengen.KYOKA_KBN) > 0 Then
@@ -195,7 +195,7 @@ Public Class CLS_M30_Kengen
                     End If
                     typKengen.SubItem.Add(typSubKengen)
                 End If
-                If PermissionRules.FK01_Kengen_CanPrint(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanPrint(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 64 '  As Integer '    '許可区分
                     If (typSubKengen.KYOKA_KBN And typKengen.KYOKA_KBN) > 0 Then
@@ -203,7 +203,7 @@ Public Class CLS_M30_Kengen
                     End If
                     typKengen.SubItem.Add(typSubKengen)
                 End If
-                If PermissionRules.FK01_Kengen_CanExcel(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanExcel(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 128 '  As Integer '    '許可区分
                     If (typSubKengen.KYOKA_KBN And typKengen.KYOKA_KBN) > 0 Then
@@ -211,7 +211,7 @@ Public Class CLS_M30_Kengen
                     End If
                     typKengen.SubItem.Add(typSubKengen)
                 End If
-                If PermissionRules.FK01_Kengen_CanSyokai(typKengen.KINOU_MAX) Then
+                If FK01.FK01_Kengen_CanSyokai(typKengen.KINOU_MAX) Then
                     typSubKengen.Initialize()
                     typSubKengen.KYOKA_KBN = 256 '  As Integer '    '許可区分
                     If (typSubKengen.KYOKA_KBN And typKengen.KYOKA_KBN) > 0 Then
@@ -293,7 +293,7 @@ Public Class CLS_M30_Kengen
         ' here.
         SQL.AppendLine(" C12.HYOJI_ITI > 0 AND ")
         SQL.AppendLine(" C12.SIYO_KBN = 1 AND ")
-        SQL.AppendLine(" C12.KAISYA_CD = '" & PermissionRules.gstrKaiCd & "' ")
+        SQL.AppendLine(" C12.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         SQL.AppendLine("ORDER BY C12.BUNRUI_NO, C12.HYOJI_ITI ")
 
         Return SQL.ToString
@@ -328,18 +328,18 @@ Public Class CLS_M30_Kengen
             SQL.AppendLine(" C12.KAISYA_CD = M30.KAISYA_CD ")
             SQL.AppendLine("WHERE")
             SQL.AppendLine(" M30.TAN_CD = '" & Replace(Trim(PI_TanCd), "'", "''") & "' AND ")
-            SQL.AppendLine(" M30.KAISYA_CD = '" & PermissionRules.gstrKaiCd & "' ")
+            SQL.AppendLine(" M30.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             DsMain = New DataSet
-            Dim err As DbAccessDef.Com01Err
+            Dim err As Com01Def.Com01Err
             err = m_Com01.ExecuteAdapter(SQL.ToString, DsMain, "")
             If err < 0 Then
                 PO_ErrMsg = "担当者権限マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf err = DbAccessDef.Com01Err.Inv Then
+            ElseIf err = Com01Def.Com01Err.Inv Then
                 ' Inv here means the staff member has no counted rows; GetKengen takes this as no
                 ' permissions rather than a failure.
-                intRtn = CInt(DbAccessDef.Com01Err.Inv)
+                intRtn = CInt(Com01Def.Com01Err.Inv)
                 DsMain.Dispose()
                 DsMain = Nothing
                 Exit Try
@@ -378,7 +378,7 @@ Public Class CLS_M30_Kengen
     ''' roll back on a nonzero result. An empty PI_DataList leaves the staff member with no rows.
     ''' </summary>
     Public Function FncUpdate(ByRef PI_TanCd As String, ByRef PI_DataList As List(Of gtypKengen), ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim err As DbAccessDef.Com01Err
+        Dim err As Com01Def.Com01Err
         Dim blnTran As Boolean = False
         Dim strSql As New StringBuilder
         Dim lngCnt As Integer
@@ -398,7 +398,7 @@ Public Class CLS_M30_Kengen
             '更新系SQL発行準備
             If PI_CanCommit = True Then
                 err = Me.m_Com01.BeginTrans()
-                If err <> DbAccessDef.Com01Err.Ok Then
+                If err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -420,22 +420,22 @@ Public Class CLS_M30_Kengen
                 strSql.AppendLine(" (KAISYA_CD, TAN_CD, PG_ID, KYOKA_KBN, TRK_YMD, MNT_YMD, INPMAN) ")
                 strSql.AppendLine("VALUES")
                 strSql.AppendFormat(" ('{0}', '{1}', '{2}',{3},'{4}','{5}','{6}') " _
-                                    , PermissionRules.gstrKaiCd _
+                                    , FK01.gstrKaiCd _
                                     , Replace(PI_TanCd, "'", "''") _
                                     , PI_DataList(Index).PG_ID _
                                     , PI_DataList(Index).KYOKA_KBN _
-                                    , PermissionRules.gcnnMain.GetSvrTime(False) _
-                                    , PermissionRules.gcnnMain.GetSvrTime(False) _
-                                    , PermissionRules.gstrInpMan)
+                                    , FK01.gcnnMain.GetSvrTime(False) _
+                                    , FK01.gcnnMain.GetSvrTime(False) _
+                                    , FK01.gstrInpMan)
                 err = m_Com01.RunSql(strSql.ToString, lngCnt)
                 ' LockErr is returned as its own code so the caller can tell another terminal's
                 ' lock from other failures.
-                If err = DbAccessDef.Com01Err.LockErr Then
+                If err = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(担当者権限マスタ　担当者コード[" & PI_TanCd & "])"
-                    lngResult = CInt(DbAccessDef.Com01Err.LockErr)
+                    lngResult = CInt(Com01Def.Com01Err.LockErr)
                     Exit Try
-                ElseIf err <> DbAccessDef.Com01Err.Ok Then
+                ElseIf err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "担当者権限マスタの追加に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & "(担当者権限マスタ　担当者コード[" & PI_TanCd & "])"
                     Exit Try
@@ -477,7 +477,7 @@ Public Class CLS_M30_Kengen
     ''' </summary>
     Public Function FncDelete(ByVal PI_TanCd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        Dim err As DbAccessDef.Com01Err
+        Dim err As Com01Def.Com01Err
         Dim blnTran As Boolean = False
         Dim strSql As New StringBuilder
         Dim lngResult As Integer = -255
@@ -487,7 +487,7 @@ Public Class CLS_M30_Kengen
 
             If PI_CanCommit = True Then
                 err = Me.m_Com01.BeginTrans()
-                If err <> DbAccessDef.Com01Err.Ok Then
+                If err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -496,15 +496,15 @@ Public Class CLS_M30_Kengen
 
             strSql.AppendLine("DELETE FROM M30_KENGEN WHERE ")
             strSql.AppendLine(" TAN_CD ='" & Replace(PI_TanCd, "'", "''") & "' AND ")
-            strSql.AppendLine(" KAISYA_CD ='" & PermissionRules.gstrKaiCd & "'")
+            strSql.AppendLine(" KAISYA_CD ='" & FK01.gstrKaiCd & "'")
 
             err = Me.m_Com01.RunSql(strSql.ToString, 0)
-            If err = DbAccessDef.Com01Err.LockErr Then
+            If err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため、削除処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(担当者権限マスタ　担当者コード[" & PI_TanCd & "])"
-                lngResult = CInt(DbAccessDef.Com01Err.LockErr)
+                lngResult = CInt(Com01Def.Com01Err.LockErr)
                 Exit Try
-            ElseIf err <> DbAccessDef.Com01Err.Ok Then
+            ElseIf err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "担当者権限マスタの削除に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(担当者権限マスタ　担当者コード[" & PI_TanCd & "])"
                 Exit Try
@@ -538,7 +538,7 @@ Public Class CLS_M30_Kengen
     End Function
 
     Public Function FncLockMyRec(ByVal PI_TanCd As String, ByRef PO_ErrMsg As String) As Integer
-        Dim err As DbAccessDef.Com01Err
+        Dim err As Com01Def.Com01Err
         Dim strSql As String
         Dim dstMain As DataSet = Nothing
         Dim lngResult As Integer = -255
@@ -551,16 +551,16 @@ Public Class CLS_M30_Kengen
             strSql = "SELECT CNTER FROM M30_KENGEN WITH (UPDLOCK) "
             strSql = strSql & "WHERE "
             strSql = strSql & " TAN_CD = '" & Replace(PI_TanCd, "'", "''") & "' AND "
-            strSql = strSql & " KAISYA_CD = '" & PermissionRules.gstrKaiCd & "' "
+            strSql = strSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             dstMain = New DataSet
             err = Me.m_Com01.ExecuteAdapter(strSql, dstMain, "")
             ' The busy message is set, but the return value stays -255.
-            If err = DbAccessDef.Com01Err.LockErr Then
+            If err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため更新できません。"
                 PO_ErrMsg = PO_ErrMsg & "(担当者権限マスタ　担当者コード[" & PI_TanCd & "])"
                 Exit Try
-            ElseIf err <> DbAccessDef.Com01Err.Ok And err <> DbAccessDef.Com01Err.Inv Then
+            ElseIf err <> Com01Def.Com01Err.Ok And err <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "ロックに失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(担当者権限マスタ　担当者コード[" & PI_TanCd & "])"
                 Exit Try
@@ -629,18 +629,18 @@ Public Class CLS_M30_Kengen
             ' Unlike FncMakeSqlRead this keeps rows with HYOJI_ITI 0, so the category-name rows
             ' are in the list too; positions above 36 are left out.
             SQL.AppendLine(" HYOJI_ITI <= 36 AND ")
-            SQL.AppendLine(" KAISYA_CD = '" & PermissionRules.gstrKaiCd & "' ")
+            SQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine("ORDER BY BUNRUI_NO, HYOJI_ITI ")
 
             dstMain = New DataSet
-            Dim err As DbAccessDef.Com01Err
+            Dim err As Com01Def.Com01Err
             err = m_Com01.ExecuteAdapter(SQL.ToString, dstMain, "")
             If err < 0 Then
                 PO_ErrMsg = "プログラムテーブルの読み込みに失敗しました。"
                 Exit Try
-            ElseIf err = DbAccessDef.Com01Err.Inv Then
+            ElseIf err = Com01Def.Com01Err.Inv Then
                 ' Inv returns with the list unchanged; the Finally block disposes the data set.
-                lngResult = CInt(DbAccessDef.Com01Err.Inv)
+                lngResult = CInt(Com01Def.Com01Err.Inv)
                 Exit Try
             End If
 
@@ -710,16 +710,16 @@ Public Class CLS_M30_Kengen
             ' HYOJI_ITI 0 marks a row whose PG_NM is the category name; SIYO_KBN is not checked
             ' here.
             SQL.AppendLine(" HYOJI_ITI = 0 AND ")
-            SQL.AppendLine(" KAISYA_CD = '" & PermissionRules.gstrKaiCd & "' ")
+            SQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             SQL.AppendLine("ORDER BY BUNRUI_NO ")
 
             DsMain = New DataSet
-            Dim err As DbAccessDef.Com01Err
+            Dim err As Com01Def.Com01Err
             err = m_Com01.ExecuteAdapter(SQL.ToString, DsMain, "")
             If err < 0 Then
                 PO_ErrMsg = "プログラムテーブルから分類名の取得に失敗しました。"
                 Exit Try
-            ElseIf err = DbAccessDef.Com01Err.Inv Then
+            ElseIf err = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "プログラムテーブルに分類名が１つもありませんでした。"
                 DsMain.Dispose()
                 DsMain = Nothing

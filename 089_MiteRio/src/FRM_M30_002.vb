@@ -44,7 +44,7 @@ Public Class FRM_M30_002
 
             Exit Sub
         End If
-        PermissionRules.FK01_WriteOpeLog("複写", "複写元担当者コード: " & m_SrcTanCd _
+        FK01.FK01_WriteOpeLog("複写", "複写元担当者コード: " & m_SrcTanCd _
                                      & ", 複写先担当者コード: " & txtTanCd.Text)
 
         ' This stays "" on cancel or Esc. Close leaves the result as Cancel either way, so callers

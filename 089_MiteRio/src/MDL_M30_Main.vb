@@ -54,16 +54,16 @@ Module MDL_M30_Main
                 System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
                 'プログラムID設定
-                PermissionRules.gstrPgID = MDL_M30_Main.C_PG_ID
+                FK01.gstrPgID = MDL_M30_Main.C_PG_ID
 
                 '初期処理
-                If (PermissionRules.FK01_Initialize(True, strMsg) <> 0) Then
+                If (FK01.FK01_Initialize(True, strMsg) <> 0) Then
                     ' Finally still runs here: the message from initialization is shown and the
                     ' mutex released, but FK01_Finalize is skipped.
                     Exit Sub
                 End If
 
-                PermissionRules.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Using frmbase As New TantoPermissionForm()
 
@@ -78,7 +78,7 @@ Module MDL_M30_Main
                 End Using
 
                 '終了処理
-                PermissionRules.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

@@ -220,7 +220,7 @@ Public Class LabelIssueForm
         Try
 
             '印刷帳票名の設定
-            m_ExcelTemplateNm = "FkHb_ListFmt" & ProgramSession.gstrPgID & "_" & ProgramSession.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' The caption takes the title label's text, replacing the designer Text.
             Me.Text = Me.lblFrmTitle.Text
@@ -262,7 +262,7 @@ Public Class LabelIssueForm
             Me.cboRow.Text = "1"
 
             '用紙イニ読み込み
-            If (IniFileService.Com05_IniGet(ProgramSession.gstrMyPgIniFullPath, Me.Name, "yousi", retStr) = 0) Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "yousi", retStr) = 0) Then
                 ' Setting the paper raises cboYousi_SelectedIndexChanged, which rebuilds cboCol
                 ' and cboRow and resets both to index 0. The paper must therefore be restored
                 ' before the start position. retStr converts implicitly, and text that is not a
@@ -272,7 +272,7 @@ Public Class LabelIssueForm
                 Me.cboYousi.SelectedIndex = 0
             End If
             '開始位置（横）読み込み
-            If (IniFileService.Com05_IniGet(ProgramSession.gstrMyPgIniFullPath, Me.Name, "Col", retStr) = 0) Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Col", retStr) = 0) Then
                 ' The saved value is a SelectedIndex, which is written as "-1" when nothing was
                 ' selected. Both "-1" and empty fall back to the first position.
                 If retStr = "" Or retStr = "-1" Then
@@ -285,7 +285,7 @@ Public Class LabelIssueForm
                 Me.cboCol.Text = "2"
             End If
             '開始位置（縦）読み込み
-            If (IniFileService.Com05_IniGet(ProgramSession.gstrMyPgIniFullPath, Me.Name, "Row", retStr) = 0) Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Row", retStr) = 0) Then
                 If retStr = "" Or retStr = "-1" Then
                     Me.cboRow.SelectedIndex = 0
                 Else
@@ -338,7 +338,7 @@ Public Class LabelIssueForm
 
         Try
             '更新ができる状態かチェック
-            ret = ProgramSession.FK01_UpdateActivePG(MDL_ML61_Main.ProgramId, Me.Handle, strWHMsg)
+            ret = FK01.FK01_UpdateActivePG(MDL_ML61_Main.ProgramId, Me.Handle, strWHMsg)
             ' Any result below CINT_RET_EXIST stops here, before shortcuts, window state, printer
             ' list and buttons are set up.
             If ret < ML61_Const.CINT_RET_EXIST Then
@@ -349,7 +349,7 @@ Public Class LabelIssueForm
 
             '画面（コントロール等）の初期化
             '共通クラスの初期化
-            ret = ProgramSession.FK01_Initialize(True, strWHMsg)
+            ret = FK01.FK01_Initialize(True, strWHMsg)
             If ret.Equals(ML61_Const.CINT_RET_EXIST) = False Then
                 MessageBox.Show(strWHMsg, ML61_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
@@ -402,17 +402,17 @@ Public Class LabelIssueForm
             Dim strDftPrinter As String = ""
             Dim strWkPrinter As String = ""
             ' A saved printer name is used only when the read succeeds and the value is not empty.
-            If IniFileService.Com05_IniGet(ProgramSession.gstrMyPgIniFullPath,
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath,
               ML61_Const.CSTR_INI_KEY_SECTION_FIXED,
               ML61_Const.CSTR_INI_PRINTER_LABEL, retc) = 0 And retc <> "" Then
                 strWkPrinter = CStr(Trim(retc))
             End If
 
             '共通関数チェック
-            Dim strPrinterName As String = ReportUtility.Com02_CheckWanPrinter(strWkPrinter, "", False)
+            Dim strPrinterName As String = Com02.Com02_CheckWanPrinter(strWkPrinter, "", False)
 
             'デフォルトのプリンター
-            Dim arrPrtName() As String = PrinterList.FK04_GetPrinter(strDftPrinter)
+            Dim arrPrtName() As String = FK04.FK04_GetPrinter(strDftPrinter)
 
             Dim iPrtCnt As Integer
             For iPrtCnt = 0 To arrPrtName.Length - 1
@@ -421,10 +421,10 @@ Public Class LabelIssueForm
 
             If Not strPrinterName = "" Then
                 '設定あり
-                PrinterList.FK04_GetComboSelectIndex(cboPrinter, strPrinterName, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strPrinterName, True, 0, 1)
             Else
                 '設定なし
-                PrinterList.FK04_GetComboSelectIndex(cboPrinter, strDftPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strDftPrinter, True, 0, 1)
                 ' If the default printer is not in the list either, the first listed printer is
                 ' selected.
                 If Me.cboPrinter.SelectedIndex = -1 And Me.cboPrinter.Items.Count > 0 Then
@@ -521,7 +521,7 @@ Public Class LabelIssueForm
 
         Try
             '前回のウィンドウサイズをIniファイルより取得し、復元
-            ret = IniFileService.Com05_IniGet(MDL_ML61_Main.IniFilePath,
+            ret = Com05.Com05_IniGet(MDL_ML61_Main.IniFilePath,
                                           ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                           ML61_Const.CSTR_INI_KEY_FORM_STATE, strRet)
 
@@ -536,7 +536,7 @@ Public Class LabelIssueForm
 
                 ElseIf Not CDbl(strRet).Equals(CDbl(FormWindowState.Minimized)) Then
                     'ウィンドウサイズ(WIDTH)
-                    ret = IniFileService.Com05_IniGet(MDL_ML61_Main.IniFilePath,
+                    ret = Com05.Com05_IniGet(MDL_ML61_Main.IniFilePath,
                                                   ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                   ML61_Const.CSTR_INI_KEY_FORM_WIDTH, strRet)
 
@@ -547,7 +547,7 @@ Public Class LabelIssueForm
                     End If
 
                     'ウィンドウサイズ(HEIGHT)
-                    ret = IniFileService.Com05_IniGet(MDL_ML61_Main.IniFilePath,
+                    ret = Com05.Com05_IniGet(MDL_ML61_Main.IniFilePath,
                                                   ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                   ML61_Const.CSTR_INI_KEY_FORM_HIGHT, strRet)
 
@@ -556,7 +556,7 @@ Public Class LabelIssueForm
                     End If
 
                     'ロケーション(TOP)
-                    ret = IniFileService.Com05_IniGet(MDL_ML61_Main.IniFilePath,
+                    ret = Com05.Com05_IniGet(MDL_ML61_Main.IniFilePath,
                                                   ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                   ML61_Const.CSTR_INI_KEY_LOCATION_TOP, strRet)
 
@@ -565,7 +565,7 @@ Public Class LabelIssueForm
                     End If
 
                     'ロケーション(LEFT)
-                    ret = IniFileService.Com05_IniGet(MDL_ML61_Main.IniFilePath,
+                    ret = Com05.Com05_IniGet(MDL_ML61_Main.IniFilePath,
                                                   ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                   ML61_Const.CSTR_INI_KEY_LOCATION_LEFT, strRet)
 
@@ -592,12 +592,12 @@ Public Class LabelIssueForm
         Try
 
             If chkPrintPrev.Checked.Equals(True) Then
-                IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath, ML61_Const.CSTR_INI_KEY_SECTION_FIXED, ML61_Const.CSTR_INI_KEY_PREVIEW, "1")
+                Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath, ML61_Const.CSTR_INI_KEY_SECTION_FIXED, ML61_Const.CSTR_INI_KEY_PREVIEW, "1")
             Else
-                IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath, ML61_Const.CSTR_INI_KEY_SECTION_FIXED, ML61_Const.CSTR_INI_KEY_PREVIEW, "0")
+                Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath, ML61_Const.CSTR_INI_KEY_SECTION_FIXED, ML61_Const.CSTR_INI_KEY_PREVIEW, "0")
             End If
             '用紙イニ書き込み
-            IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath, Me.Name, "yousi", CStr(Me.cboYousi.SelectedIndex))
+            Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath, Me.Name, "yousi", CStr(Me.cboYousi.SelectedIndex))
         Catch ex As Exception
             Call MDL_ML61_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, New StackTrace().GetFrame(1))
         End Try
@@ -617,7 +617,7 @@ Public Class LabelIssueForm
 
         Try
             '該当データ検索処理
-            If Not MDL_ML61_Main.MyDbManager.ExecuteAdapter(strSql, dsData, "").Equals(DbDefinitions.Com01Err.Ok) Then
+            If Not MDL_ML61_Main.MyDbManager.ExecuteAdapter(strSql, dsData, "").Equals(Com01Def.Com01Err.Ok) Then
                 ' A failed query returns Nothing without a message here.
                 Return Nothing
             End If
@@ -676,7 +676,7 @@ Public Class LabelIssueForm
     ''' </summary>
     ''' <returns>True;成功　False;失敗</returns>
     ''' <remarks></remarks>
-    Private Function SetReport(ByRef frmCom09_001 As ProgressForm) As Boolean
+    Private Function SetReport(ByRef frmCom09_001 As FRM_COM09_001) As Boolean
 
         Dim dtMeisaiData As DataTable = MyDetailData
         Dim ht As Hashtable = ML61_Const.MyIniData
@@ -687,7 +687,7 @@ Public Class LabelIssueForm
             'タイトル設定
             SetPrintName()
             '印刷時テンプレートのパスの設定
-            XlsxReport1.FileName = ProgramSession.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+            XlsxReport1.FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
             '帳票出力開始
             XlsxReport1.Report.Start("ラベル")
             XlsxReport1.Report.File()
@@ -1146,7 +1146,7 @@ Public Class LabelIssueForm
                 Dim frm As FRM_COM01_Preview
                 ' PrintNm carries the printer resolved in SubF10Syori through MyPrinterLabel.
                 frm = New FRM_COM01_Preview("ラベル",
-                                            ProgramSession.gstrMyTmpDirNm & "\" & "ラベル",
+                                            FK01.gstrMyTmpDirNm & "\" & "ラベル",
                                             MyPrintInfo.Rows(intCnt)("PrintNm").ToString)
 
                 '★レポートデータを設定
@@ -1188,8 +1188,8 @@ Public Class LabelIssueForm
 
         'デザインファイル存在チェック
         Try
-            If IniFileService.Com05_CheckFileExist(ProgramSession.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                MessageBox.Show("デザインファイルがありません" & vbCrLf & "(" & ProgramSession.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")", ML61_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+                MessageBox.Show("デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")", ML61_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             End If
         Catch ex As Exception
@@ -1284,7 +1284,7 @@ Public Class LabelIssueForm
                         sbSql.AppendFormat(" M32_TOKSK " & vbCrLf)
                         sbSql.AppendFormat(" WHERE" & vbCrLf)
                         ' Every query is limited to the session's company and to SIYO_KBN '1'.
-                        sbSql.AppendFormat(" KAISYA_CD = '" & ProgramSession.gstrKaiCd & "' " & vbCrLf)
+                        sbSql.AppendFormat(" KAISYA_CD = '" & FK01.gstrKaiCd & "' " & vbCrLf)
                         sbSql.AppendFormat(" AND SIYO_KBN = '1' " & vbCrLf)
                         If Not txtTokskCd_Fr.Text = "" Then
                             ' Doubling single quotes keeps a quote typed in a code box inside the
@@ -1327,7 +1327,7 @@ Public Class LabelIssueForm
                         sbSql.AppendFormat("   AND NOU.ADR1 <> 'SAME AS CONSIGNEE'" & vbCrLf)
                         sbSql.AppendFormat("   AND NOU.TOKSK_CD = TOK.TOKSK_CD" & vbCrLf)
                         sbSql.AppendFormat(" WHERE" & vbCrLf)
-                        sbSql.AppendFormat(" TOK.KAISYA_CD = '" & ProgramSession.gstrKaiCd & "' " & vbCrLf)
+                        sbSql.AppendFormat(" TOK.KAISYA_CD = '" & FK01.gstrKaiCd & "' " & vbCrLf)
                         sbSql.AppendFormat(" AND TOK.SIYO_KBN = '1' " & vbCrLf)
                         If Not txtTokskCd_Fr.Text = "" Then
                             sbSql.AppendFormat("AND TOK.TOKSK_CD >= '" & Replace(txtTokskCd_Fr.Text, "'", "''") & "'" & vbCrLf)
@@ -1352,7 +1352,7 @@ Public Class LabelIssueForm
                     sbSql.AppendFormat(" FROM" & vbCrLf)
                     sbSql.AppendFormat(" M42_SIRSK" & vbCrLf)
                     sbSql.AppendFormat(" WHERE" & vbCrLf)
-                    sbSql.AppendFormat(" KAISYA_CD = '" & ProgramSession.gstrKaiCd & "' " & vbCrLf)
+                    sbSql.AppendFormat(" KAISYA_CD = '" & FK01.gstrKaiCd & "' " & vbCrLf)
                     sbSql.AppendFormat(" AND SIYO_KBN = '1' " & vbCrLf)
                     If Not txtSirskCd_F.Text = "" Then
                         sbSql.AppendFormat("AND SIRSK_CD >= '" & Replace(txtSirskCd_F.Text, "'", "''") & "'" & vbCrLf)
@@ -1376,7 +1376,7 @@ Public Class LabelIssueForm
                     sbSql.AppendFormat(" FROM" & vbCrLf)
                     sbSql.AppendFormat(" M33_NOUNYUSAKI" & vbCrLf)
                     sbSql.AppendFormat(" WHERE" & vbCrLf)
-                    sbSql.AppendFormat(" KAISYA_CD = '" & ProgramSession.gstrKaiCd & "' " & vbCrLf)
+                    sbSql.AppendFormat(" KAISYA_CD = '" & FK01.gstrKaiCd & "' " & vbCrLf)
                     sbSql.AppendFormat(" AND SIYO_KBN = '1 ' " & vbCrLf)
                     If Not txtNounyuCd_Fr.Text = "" Then
                         sbSql.AppendFormat("AND NOUNYU_CD >= '" & Replace(txtNounyuCd_Fr.Text, "'", "''") & "'" & vbCrLf)
@@ -1503,9 +1503,9 @@ Public Class LabelIssueForm
         '得意先コード（終了）が空なら必ず同じ値をセットする
         If txtTokskCd_To.Text.Trim.Equals(String.Empty) Then
             txtTokskCd_To.Text = txtTokskCd_Fr.Text
-            Dim retData As Integer = MasterSearch.FK02_Search_Toksk(txtTokskCd_To.Text, False, MasterSearch.UsageFlag.SiyoOn, "", 0, 0)
+            Dim retData As Integer = FK02.FK02_Search_Toksk(txtTokskCd_To.Text, False, FK02.UsageFlag.SiyoOn, "", 0, 0)
             If retData.Equals(ML61_Const.CINT_RET_EXIST) Then
-                Me.lblTokskRm_To.Text = MasterSearch.gusrFK02_Toksk.TOKSK_RM
+                Me.lblTokskRm_To.Text = FK02.gusrFK02_Toksk.TOKSK_RM
             Else
                 Me.lblTokskRm_To.Text = String.Empty
             End If
@@ -1516,9 +1516,9 @@ Public Class LabelIssueForm
         '仕入先コード（終了）が空なら必ず同じ値をセットする
         If txtSirskCd_T.Text.Trim.Equals(String.Empty) Then
             txtSirskCd_T.Text = txtSirskCd_F.Text
-            Dim retData As Integer = MasterSearch.FK02_Search_Sirsk(txtSirskCd_T.Text, False, MasterSearch.UsageFlag.SiyoOn, "", 0, 0)
+            Dim retData As Integer = FK02.FK02_Search_Sirsk(txtSirskCd_T.Text, False, FK02.UsageFlag.SiyoOn, "", 0, 0)
             If retData.Equals(ML61_Const.CINT_RET_EXIST) Then
-                Me.lblSirskNm_T.Text = MasterSearch.gusrFK02_Sirsk.SIRSK_RM
+                Me.lblSirskNm_T.Text = FK02.gusrFK02_Sirsk.SIRSK_RM
             Else
                 Me.lblSirskNm_T.Text = String.Empty
             End If
@@ -1529,9 +1529,9 @@ Public Class LabelIssueForm
         '納入先コード（終了）が空なら必ず同じ値をセットする
         If txtNounyuCd_To.Text.Trim.Equals(String.Empty) Then
             txtNounyuCd_To.Text = txtNounyuCd_Fr.Text
-            Dim retData As Integer = MasterSearch.FK02_Search_Nounyusaki(txtTokskCd_To.Text, txtNounyuCd_To.Text, False, MasterSearch.UsageFlag.SiyoOn, "")
+            Dim retData As Integer = FK02.FK02_Search_Nounyusaki(txtTokskCd_To.Text, txtNounyuCd_To.Text, False, FK02.UsageFlag.SiyoOn, "")
             If retData.Equals(ML61_Const.CINT_RET_EXIST) Then
-                Me.lblNounyuSakiNm_To.Text = MasterSearch.gusrFK02_Nounyu.NOUNYU_RM
+                Me.lblNounyuSakiNm_To.Text = FK02.gusrFK02_Nounyu.NOUNYU_RM
             Else
                 Me.lblNounyuSakiNm_To.Text = String.Empty
             End If
@@ -1632,7 +1632,7 @@ Public Class LabelIssueForm
     ''' </summary>
     ''' <remarks></remarks>
     Protected Overrides Sub SubF10Syori()
-        Dim frmCom09_001 As ProgressForm = Nothing
+        Dim frmCom09_001 As FRM_COM09_001 = Nothing
         Dim ht As Hashtable = ML61_Const.MyIniData
         Dim ii As Integer = 0
         Try
@@ -1663,7 +1663,7 @@ Public Class LabelIssueForm
             End Select
             ' The log entry is written before any validation, so rejected and cancelled runs are
             ' logged too.
-            Call ProgramSession.FK01_WriteOpeLog("発行", strMsg)
+            Call FK01.FK01_WriteOpeLog("発行", strMsg)
 
             '出力条件入力書式チェック
             If ChkHeaderInput.Equals(False) Then
@@ -1698,7 +1698,7 @@ Public Class LabelIssueForm
             Dim strPrinterName As String = If(Me.cboPrinter.SelectedItem Is Nothing, "", Me.cboPrinter.SelectedItem.Text)
             Dim strLBLWKPrinter As String = ""
 
-            strLBLWKPrinter = ReportUtility.Com02_CheckWanPrinter(strPrinterName, strDefaultPrinter, isDefaultPrinter)
+            strLBLWKPrinter = Com02.Com02_CheckWanPrinter(strPrinterName, strDefaultPrinter, isDefaultPrinter)
             If Not strLBLWKPrinter = "" Then
                 'プリンター設定あり
                 ML61_Const.MyPrinterLabel = strLBLWKPrinter
@@ -1717,7 +1717,7 @@ Public Class LabelIssueForm
 
             'ラベル帳票印刷処理開始
             'プログレスフォーム（中止フォーム）を開く
-            frmCom09_001 = New ProgressForm(Me, True, ML61_Const.CSTR_COM09_001_TITLE)
+            frmCom09_001 = New FRM_COM09_001(Me, True, ML61_Const.CSTR_COM09_001_TITLE)
             frmCom09_001.TopMost = True
 
             '印刷情報テーブルを作成
@@ -1770,34 +1770,34 @@ Public Class LabelIssueForm
     End Sub
 
     Private Sub XlsxReport1_Error(sender As Object, e As ReportErrorEventArgs) Handles XlsxReport1.Error
-        Call ReportUtility.Com02_JudgeVBReportError(XlsxReport1, e)
+        Call Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
     Private Sub FRM_ML61_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Try
             '終了ログを残す
-            Call ProgramSession.FK01_WriteOpeLog("終了", "")
+            Call FK01.FK01_WriteOpeLog("終了", "")
 
             'ウィンドウサイズの保存
-            Call IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath,
+            Call Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath,
                                          ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                     ML61_Const.CSTR_INI_KEY_FORM_STATE, CStr(Me.WindowState))
 
             ' Width, height, top and left are saved in every window state. InitFormInfo reapplies
             ' them only for a normal window.
-            Call IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath,
+            Call Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath,
                                          ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                     ML61_Const.CSTR_INI_KEY_FORM_WIDTH, CStr(Me.Width))
 
-            Call IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath,
+            Call Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath,
                                          ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                     ML61_Const.CSTR_INI_KEY_FORM_HIGHT, CStr(Me.Height))
 
-            Call IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath,
+            Call Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath,
                                          ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                     ML61_Const.CSTR_INI_KEY_LOCATION_TOP, CStr(Me.Top))
 
-            Call IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath,
+            Call Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath,
                                          ML61_Const.CSTR_INI_KEY_SECTION_FRM,
                                                     ML61_Const.CSTR_INI_KEY_LOCATION_LEFT, CStr(Me.Left))
 
@@ -1809,11 +1809,11 @@ Public Class LabelIssueForm
 
             ' Col and Row are saved as SelectedIndex and read back as an index in the constructor,
             ' so the list order must stay 1, 2, 3 and so on.
-            Call IniFileService.Com05_IniSet(ProgramSession.gstrMyPgIniFullPath, Me.Name, "Col", CStr(Me.cboCol.SelectedIndex))
-            Call IniFileService.Com05_IniSet(ProgramSession.gstrMyPgIniFullPath, Me.Name, "Row", CStr(Me.cboRow.SelectedIndex))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Col", CStr(Me.cboCol.SelectedIndex))
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Row", CStr(Me.cboRow.SelectedIndex))
 
             'プリンター名(ラベル)設定
-            Call IniFileService.Com05_IniSet(MDL_ML61_Main.IniFilePath, ML61_Const.CSTR_INI_KEY_SECTION_FIXED, ML61_Const.CSTR_INI_PRINTER_LABEL, Me.cboPrinter.Text.Trim)
+            Call Com05.Com05_IniSet(MDL_ML61_Main.IniFilePath, ML61_Const.CSTR_INI_KEY_SECTION_FIXED, ML61_Const.CSTR_INI_PRINTER_LABEL, Me.cboPrinter.Text.Trim)
 
         Catch ex As Exception
             '例外catch時処理

@@ -11,7 +11,7 @@ Imports System.Runtime.InteropServices
 Imports System.Text
 
 Partial Public Class ExpenseListForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     Private Const C_URIINP_EXENAME As String = "FkHb_D11.exe"    'Mod 2021.01.20 売上入力のexe名
 

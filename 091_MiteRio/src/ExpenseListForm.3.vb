@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 Partial Public Class ExpenseListForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
 
     '=========================================================================
@@ -54,16 +54,16 @@ Partial Public Class ExpenseListForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            SyoriBtnChg(BaseListForm.SyoriBtnIdxCom.F6, BaseListForm.SyoriBtnState.OutOfUse)
-            SyoriBtnChg(BaseListForm.SyoriBtnIdxCom.F10, BaseListForm.SyoriBtnState.OutOfUse)
-            SyoriBtnChg(BaseListForm.SyoriBtnIdxCom.F11, BaseListForm.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
             If Me.FncErrCheck() < 0 Then Exit Sub
             ' The grid stays hidden until ShowData succeeds, so any failure, cancel or empty
             ' result leaves it hidden.
             SalesSpread.Visible = False
 
-            MDL_LS45_Main.m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            MDL_LS45_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
 
             '----------------------------------------------------------------------------
             '   データ取得
@@ -95,7 +95,7 @@ Partial Public Class ExpenseListForm
             SalesSpread.ActiveSheet.SetActiveCell(0, 0)
             SalesSpread.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
-            AppContext.FK01_FncToTopGamen(Me.Handle, msg1)
+            FK01.FK01_FncToTopGamen(Me.Handle, msg1)
             MDL_LS45_Main.m_frmSyori.Close()
             MDL_LS45_Main.m_frmSyori = Nothing
 
@@ -114,7 +114,7 @@ Partial Public Class ExpenseListForm
             ' empty Catch absorbs it. This block is what closes the progress form on every early
             ' exit.
             Try
-                AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 MDL_LS45_Main.m_frmSyori.Close()
                 MDL_LS45_Main.m_frmSyori = Nothing
@@ -258,7 +258,7 @@ Partial Public Class ExpenseListForm
 
             ' The log records dates, customer, product range and allocation; warehouse and
             ' business unit are not logged.
-            AppContext.FK01_WriteOpeLog("集計", "売上日: " & DateConvertHelper.Com06_DayFmt(m_Joken.KikanFr) & "～" & DateConvertHelper.Com06_DayFmt(m_Joken.KikanTo) &
+            FK01.FK01_WriteOpeLog("集計", "売上日: " & Com06.Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06.Com06_DayFmt(m_Joken.KikanTo) &
                                           ", 得意先コード: " & m_Joken.TokskCd &
                                           ", 商品コード: " & m_Joken.HinCdFr & " ～ " & m_Joken.HinCdTo &
                                           ", 配賦: " & If(m_Joken.chkHaifu_Sumi, "配賦済", "") & If(m_Joken.chkHaifu_Mi, "　未配布", ""))
@@ -313,7 +313,7 @@ Partial Public Class ExpenseListForm
             Dim dt As DataTable = _dataSet.Tables(0)
             'ワークテーブルの総レコード数をプログレスバーの最大値と等しくします
             m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
-            SalesSpread.Sheets(0).Columns(EnmSpdCol.KIKAKU).Label = AppContext.gstrKIKAKU_TITLE
+            SalesSpread.Sheets(0).Columns(EnmSpdCol.KIKAKU).Label = FK01.gstrKIKAKU_TITLE
 
             '-----------------------------------------------------
             '各表の設定を行う
@@ -368,7 +368,7 @@ Partial Public Class ExpenseListForm
                 ' Resetting RowCount to 0 before sizing clears cells left by the previous search.
                 .RowCount = 0
                 .RowCount = dt.Rows.Count
-                .Columns(EnmSpdCol.KIKAKU).Label = AppContext.gstrKIKAKU_TITLE
+                .Columns(EnmSpdCol.KIKAKU).Label = FK01.gstrKIKAKU_TITLE
 
                 ' Every column gets the text style first, and the listed columns override it
                 ' afterwards. Reversing the order would wipe the specific styles.
@@ -407,7 +407,7 @@ Partial Public Class ExpenseListForm
                         ' Column 0 is hidden and holds DATA_NO for sorting. The double-click
                         ' handler reads the sales number from the DATA_NO column.
                         .Cells(row1, 0).Text = CStr(dr.Item("DATA_NO"))  'ソート用データ
-                        .Cells(row1, colDtlYmd).Text = DateConvertHelper.Com06_DayFmt(CStr(dr.Item("DEN_YMD")))
+                        .Cells(row1, colDtlYmd).Text = Com06.Com06_DayFmt(CStr(dr.Item("DEN_YMD")))
                         .Cells(row1, colDtlNo).Text = CStr(dr.Item("DEN_NO"))
                         .Cells(row1, colTokCd).Text = CStr(dr.Item("TOKSK_CD")).Trim
                         .Cells(row1, colTokRm).Text = CStr(dr.Item("TOKSK_RM")).Trim
@@ -585,7 +585,7 @@ Partial Public Class ExpenseListForm
 
             ' The user needs edit or view permission on the sales entry program; without it the
             ' double-click does nothing.
-            If Not (AppContext.FK01_Kengen_CanEdit(m_nKyokaKbn_UriInp) Or AppContext.FK01_Kengen_CanSyokai(m_nKyokaKbn_UriInp)) Then
+            If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_UriInp) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_UriInp)) Then
                 Exit Try
             End If
 
@@ -599,19 +599,19 @@ Partial Public Class ExpenseListForm
             Me.Cursor = Cursors.WaitCursor
 
             ' The arguments are passed as one space-separated string with the sales number last.
-            Dim prmKSK As String = AppContext.gstrKaiCd & " " & AppContext.gstrInpMan & " " & AppContext.gstrTanmatu & " " & AppContext.gstrTanmatuName & " 0 即時修正 " & dispNo
+            Dim prmKSK As String = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " 0 即時修正 " & dispNo
 
             '=============================================================================
             '売上入力の起動判定
             '=============================================================================
-            Dim chkrtn As Integer = AppContext.FK01_FncCheckHyojiPG(C_URIINP_PGID, bufMain2Hwnd, msg1)
+            Dim chkrtn As Integer = FK01.FK01_FncCheckHyojiPG(C_URIINP_PGID, bufMain2Hwnd, msg1)
             If chkrtn < 0 Then
                 Exit Try
             End If
 
             ' Only one sales entry main form is allowed at a time, so an open one must be closed
             ' first.
-            If chkrtn = AppContext.CheckHyojiPG_Status.MainForm Then
+            If chkrtn = FK01.CheckHyojiPG_Status.MainForm Then
                 MessageBox.Show("売上入力画面は表示中です。先に売上入力画面を閉じてください", C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Try
             End If
@@ -624,7 +624,7 @@ Partial Public Class ExpenseListForm
             Dim whatGetPGStat As String = ""
 
             Dim rtn As Integer
-            rtn = AppContext.FK01_FncEntry_PGID(C_URIINP_PGID, whatGetPgOBJ, whatGetPGStat, msg1, False)
+            rtn = FK01.FK01_FncEntry_PGID(C_URIINP_PGID, whatGetPgOBJ, whatGetPGStat, msg1, False)
 
             ' A positive result means the program is in use on another terminal. A negative one
             ' keeps the text the call put in msg1.
@@ -650,9 +650,9 @@ Partial Public Class ExpenseListForm
                 Threading.Thread.Sleep(100)
                 chkrtn = ReadPgHandle(C_URIINP_PGID, msg1)
                 Select Case chkrtn
-                    Case AppContext.CheckHyojiPG_Status.NotOpen
+                    Case FK01.CheckHyojiPG_Status.NotOpen
                         Exit Do
-                    Case AppContext.CheckHyojiPG_Status.MainForm
+                    Case FK01.CheckHyojiPG_Status.MainForm
                         cnt = cnt + 1
                         If cnt > 50 Then
                             Exit Do

@@ -1,5 +1,5 @@
 Partial Public Class ExpenseListForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     Private Enum MyMode
         InitErr
@@ -34,7 +34,7 @@ Partial Public Class ExpenseListForm
         Dim ds As DataSet = Nothing
         Dim _ret As Integer = -255
         Dim strSQL As String
-        Dim rtn As CommonDefinitions.Com01Err
+        Dim rtn As Com01Def.Com01Err
 
         Try
             PO_ErrMsg = ""
@@ -62,7 +62,7 @@ Partial Public Class ExpenseListForm
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 GoTo EXIT_PROC
             Else
-                If rtn = CommonDefinitions.Com01Err.Inv Then
+                If rtn = Com01Def.Com01Err.Inv Then
                     _ret = 15
                     GoTo EXIT_PROC
                 Else
@@ -119,7 +119,7 @@ EXIT_PROC:
             '操作不可にする処理
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
-            Call AppContext.FK01_WriteOpeLog("印刷",
+            Call FK01.FK01_WriteOpeLog("印刷",
                                        "売上日: " & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo) &
                                        ", 得意先コード: " & m_Joken.TokskCd &
                                        ", 商品コード: " & m_Joken.HinCdFr & " ～ " & m_Joken.HinCdTo &
@@ -163,7 +163,7 @@ EXIT_PROC:
             strErrMsg = ex.Message & vbCrLf & vbCrLf & objFrame.GetMethod.ReflectedType.ToString() & vbCrLf & objFrame.GetMethod.Name
         Finally
             '2021.09 mantis1430 追加 s
-            FK01_SetDefaultPrinter(AppContext.gstrDefaultPrinterNm)
+            FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
             '2021.09 mantis1430 追加 e
             Try
                 Dim retHWND As IntPtr
@@ -200,7 +200,7 @@ EXIT_PROC:
             '操作不可にする処理
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
-            Call AppContext.FK01_WriteOpeLog("エクセル",
+            Call FK01.FK01_WriteOpeLog("エクセル",
                                        "売上日: " & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo) &
                                        ", 得意先コード: " & m_Joken.TokskCd &
                                        ", 商品コード: " & m_Joken.HinCdFr & " ～ " & m_Joken.HinCdTo &
@@ -298,7 +298,7 @@ EXIT_PROC:
 
 
             '進捗バー用フォーム表示
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ出力中"})
 
 
             '帳票用条件文字列設定処理
@@ -344,7 +344,7 @@ EXIT_PROC:
 
             Dim formHandle As IntPtr
             formHandle = Me.Handle
-            AppContext.FK01_FncToTopGamen(formHandle, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(formHandle, PO_ErrMsg)
 
             '進捗バー用フォーム終了
             m_frmSyori.Close()
@@ -600,7 +600,7 @@ EXIT_PROC:
     End Function
 
     Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        PrinterHelper.Com02_JudgeVBReportError(XlsxReport1, e)
+        Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
     Private Function ReadIni() As Integer

@@ -2,7 +2,7 @@ Imports VB = Microsoft.VisualBasic
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ExpenseListForm
-    Inherits BaseListForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -68,7 +68,7 @@ Partial Public Class ExpenseListForm
 
     '売上入力起動時用
     Private Const C_URIINP_PGID As String = "D11"
-    Private Const C_URIINP_EXENAME As String = "SeldaFen_D11.exe"
+    Private Const C_URIINP_EXENAME As String = "FkHb_D11.exe"
 
     Private Const C_XLS_SHEET_NM As String = "輸出経費リスト"
     ''' <summary>
@@ -88,7 +88,7 @@ Partial Public Class ExpenseListForm
     ''' The leading backslash means this name is appended straight to a folder path, with no
     ''' separator added between them.
     ''' </summary>
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"          'エクセル変換マクロファイル名
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"          'エクセル変換マクロファイル名
     Public Const C_XLS_CONVERT_MACRONM As String = "gSubConvert_FromVBReport"       'エクセル変換マクロ名
 
 #End Region

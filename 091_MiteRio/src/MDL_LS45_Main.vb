@@ -9,7 +9,7 @@ Module MDL_LS45_Main
     Private m_mutex As System.Threading.Mutex
 
     Public m_Joken As Joken
-    Public m_frmSyori As ProgressForm
+    Public m_frmSyori As FRM_COM09_001
 
     'INIファイル用キー項目
     Public m_iniKeyPrinterNm As String = "ZenkaiPrinterName"

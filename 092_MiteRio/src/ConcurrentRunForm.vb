@@ -52,32 +52,32 @@ Public Class ConcurrentRunForm
 
         Try
             '' アクティブPG情報更新
-            If ProgramState.FK01_UpdateActivePG(ProgramState.gstrPgID, Me.Handle, strMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsg) < 0 Then
                 Exit Try
             End If
             '' ウィンドウ状態
-            If IniFile.Com05_IniGet(ProgramState.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
                 ' WindowState is saved as its numeric value via CStr, so this compares numbers. A
                 ' non-numeric value throws and is reported as an error.
                 If wkStr = FormWindowState.Maximized Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf wkStr <> FormWindowState.Minimized Then
                     '' 画面幅
-                    If IniFile.Com05_IniGet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
                         ' A non-numeric value throws here. The remaining keys and the list load
                         ' are then skipped.
                         Me.Width = CType(wkStr, Integer)
                     End If
                     '' 画面高さ
-                    If IniFile.Com05_IniGet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
                         Me.Height = CType(wkStr, Integer)
                     End If
                     '' 画面上端位置
-                    If IniFile.Com05_IniGet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
                         Me.Top = CType(wkStr, Integer)
                     End If
                     '' 画面左端位置
-                    If IniFile.Com05_IniGet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
                         Me.Left = CType(wkStr, Integer)
                     End If
                 End If
@@ -104,11 +104,11 @@ Public Class ConcurrentRunForm
 
     Private Sub FRM_M32_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' StartPosition is Manual, so the Top and Left saved here are honoured in Load.
-        IniFile.Com05_IniSet(ProgramState.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        IniFile.Com05_IniSet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFile.Com05_IniSet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFile.Com05_IniSet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFile.Com05_IniSet(ProgramState.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
     End Sub
 
     ''' <summary>

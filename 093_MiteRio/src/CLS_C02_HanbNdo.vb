@@ -10,14 +10,14 @@ Public Class CLS_C02_HanbNdo
     '定数定義
     Private Const C_CLASS_NAME As String = "CLS_C02_HanbNdo"
     ''' <summary>DbAccessクラスメンバー</summary>
-    Public Database As DbAccess
+    Public Database As Com01
 
     ''' <summary>
     ''' CLS_C02_HanbNdoクラス初期化
     ''' </summary>
     ''' <param name="PI_Com01">I :DbAccessクラス</param>
     ''' <remarks></remarks>
-    Public Sub New(ByRef PI_Com01 As DbAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
 
         'DbAccessクラスの保存
         If PI_Com01 Is Nothing Then
@@ -45,7 +45,7 @@ Public Class CLS_C02_HanbNdo
         Dim wrtDs As DataSet = Nothing      'データセット(データ参照先)
         Dim wrtData As gtypHanbNdo          '販売年度マスタINFO取得用
         Dim rtnCode As Integer = -255       '関数戻り値
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
 
         ' gtypHanbNdo is a structure, so List.Add stores a copy. Reusing one variable for
         ' every row is therefore fine, and SetToStruct calls Initialize before each fill.
@@ -78,7 +78,7 @@ Public Class CLS_C02_HanbNdo
             End If
 
             '取得件数のチェック
-            If iCan = DbAccessDefs.Com01Err.Inv Then
+            If iCan = Com01Def.Com01Err.Inv Then
                 rtnCode = 15
                 wrtDs.Dispose()
                 wrtDs = Nothing
@@ -179,7 +179,7 @@ Public Class CLS_C02_HanbNdo
 
         Dim wrtSql As String                'SQL分
         Dim rtnCode As Integer = -255       '関数戻り値
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
 
         Try
             'エラーメッセージ初期化
@@ -206,7 +206,7 @@ Public Class CLS_C02_HanbNdo
             End If
 
             '取得件数のチェック
-            If iCan = DbAccessDefs.Com01Err.Inv Then
+            If iCan = Com01Def.Com01Err.Inv Then
                 rtnCode = 15
                 Exit Try
             End If
@@ -272,7 +272,7 @@ Public Class CLS_C02_HanbNdo
         If (PI_KaisyaCd <> "") Then
             strSql += " C.KAISYA_CD = '" & FncSqlStr(PI_KaisyaCd) & "' "
         Else
-            strSql += " C.KAISYA_CD = '" & FncSqlStr(AppContext.gstrKaiCd) & "' " 'グローバル変数より代用
+            strSql += " C.KAISYA_CD = '" & FncSqlStr(FK01.gstrKaiCd) & "' " 'グローバル変数より代用
         End If
 
         'ORDER
@@ -295,7 +295,7 @@ Public Class CLS_C02_HanbNdo
         Dim wrtSql As String                'SQL分
         Dim wrtDs As DataSet = Nothing      'データセット(データ参照先)
         Dim rtnCode As Integer = -255       '関数戻り値
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
 
         Try
             'エラーメッセージ初期化
@@ -321,7 +321,7 @@ Public Class CLS_C02_HanbNdo
             End If
 
             '取得件数のチェック
-            If iCan = DbAccessDefs.Com01Err.Inv Then
+            If iCan = Com01Def.Com01Err.Inv Then
                 rtnCode = 15
                 wrtDs.Dispose()
                 wrtDs = Nothing
@@ -366,7 +366,7 @@ Public Class CLS_C02_HanbNdo
     Public Function FncInsert(ByRef PI_AddStruct As gtypHanbNdo, ByRef PI_CanCommit As Boolean,
                               ByRef PO_ErrMsg As String, Optional PI_KaisyaCd As String = "") As Integer
 
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
         Dim tu As Boolean = False       'TRANした場合Trueとする
         Dim strSql As String            'SQL文
         Dim rtnCode As Integer = -255   '関数戻り値
@@ -380,7 +380,7 @@ Public Class CLS_C02_HanbNdo
             If PI_KaisyaCd <> "" Then
                 strKaisyaCd = PI_KaisyaCd
             Else
-                strKaisyaCd = AppContext.gstrKaiCd
+                strKaisyaCd = FK01.gstrKaiCd
             End If
 
             'SQL文字列の編集
@@ -432,12 +432,12 @@ Public Class CLS_C02_HanbNdo
             If PI_AddStruct.TRK_YMD <> "" Then
                 strSql += "'" & FncSqlStr(PI_AddStruct.TRK_YMD) & "', "       '登録年月日日時  
             Else
-                strSql += " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"
+                strSql += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             If PI_AddStruct.MNT_YMD <> "" Then
                 strSql += "'" & FncSqlStr(PI_AddStruct.MNT_YMD) & "', "       '最終更新年月日  
             Else
-                strSql += " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"
+                strSql += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
             strSql += "'" & FncSqlStr(PI_AddStruct.INPMAN) & "', "        '入力者          
@@ -450,7 +450,7 @@ Public Class CLS_C02_HanbNdo
             If PI_CanCommit = True Then
                 'トランザクションの開始
                 iCan = Database.BeginTrans()
-                If iCan <> DbAccessDefs.Com01Err.Ok Then
+                If iCan <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -467,17 +467,17 @@ Public Class CLS_C02_HanbNdo
 
             ' -100 means a row with the same company code and settlement date already exists.
             ' Both values are appended to the message.
-            If iCan = DbAccessDefs.Com01Err.PrKeyErr Then '主キーの重複の場合はエラーを返す
+            If iCan = Com01Def.Com01Err.PrKeyErr Then '主キーの重複の場合はエラーを返す
                 PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(販売年度マスタ　会社コード[" & strKaisyaCd & "]、決算年月日[" & PI_AddStruct.SETL_YMD & "])"
                 rtnCode = -100
                 Exit Try
-            ElseIf iCan = DbAccessDefs.Com01Err.LockErr Then '他の端末で使用中(ロックされている)場合はエラーを返す
+            ElseIf iCan = Com01Def.Com01Err.LockErr Then '他の端末で使用中(ロックされている)場合はエラーを返す
                 PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(販売年度マスタ　会社コード[" & strKaisyaCd & "]、決算年月日[" & PI_AddStruct.SETL_YMD & "])"
                 rtnCode = -115
                 Exit Try
-            ElseIf iCan <> DbAccessDefs.Com01Err.Ok Then  'その他のエラーの場合はエラーを返す
+            ElseIf iCan <> Com01Def.Com01Err.Ok Then  'その他のエラーの場合はエラーを返す
                 PO_ErrMsg = "販売年度マスタの追加に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(販売年度マスタ　会社コード[" & strKaisyaCd & "]、決算年月日[" & PI_AddStruct.SETL_YMD & "])"
                 Exit Try
@@ -520,7 +520,7 @@ Public Class CLS_C02_HanbNdo
     Public Function FncUpdate(ByRef PI_UpdStruct As gtypHanbNdo, ByRef PI_CanCommit As Boolean,
                               ByRef PO_ErrMsg As String, Optional PI_KaisyaCd As String = "") As Integer
 
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
         Dim tu As Boolean = False       'TRANした場合Trueとする
         Dim strSql As String            'SQL文
         Dim rtnCode As Integer = -255   '関数戻り値
@@ -535,7 +535,7 @@ Public Class CLS_C02_HanbNdo
             If PI_KaisyaCd <> "" Then
                 strKaisyaCd = PI_KaisyaCd
             Else
-                strKaisyaCd = AppContext.gstrKaiCd
+                strKaisyaCd = FK01.gstrKaiCd
             End If
 
             'まずロックする
@@ -567,7 +567,7 @@ Public Class CLS_C02_HanbNdo
             If PI_UpdStruct.MNT_YMD <> "" Then
                 strSql += " MNT_YMD = '" & FncSqlStr(PI_UpdStruct.MNT_YMD) & "', "       '最終更新年月日  
             Else
-                strSql += " MNT_YMD = '" & AppContext.gcnnMain.GetSvrTime(False) & "',"
+                strSql += " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             strSql += " INPMAN = '" & FncSqlStr(PI_UpdStruct.INPMAN) & "', "                              '入力者          
             ' The counter is raised inside the statement, not set from the caller's value.
@@ -584,7 +584,7 @@ Public Class CLS_C02_HanbNdo
             If PI_CanCommit = True Then
                 'トランザクションの開始
                 iCan = Database.BeginTrans()
-                If iCan <> DbAccessDefs.Com01Err.Ok Then
+                If iCan <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -593,8 +593,8 @@ Public Class CLS_C02_HanbNdo
             End If
             iCan = Database.RunSql(strSql, iRowSize)
 
-            If iCan <> DbAccessDefs.Com01Err.Ok Then
-                If iCan = DbAccessDefs.Com01Err.LockErr Then
+            If iCan <> Com01Def.Com01Err.Ok Then
+                If iCan = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(販売年度マスタ　会社コード[" & strKaisyaCd & "]、決算年月日[" & PI_UpdStruct.SETL_YMD & "])"
                     rtnCode = -115
@@ -647,7 +647,7 @@ Public Class CLS_C02_HanbNdo
     Public Function FncDelete(PI_SetlYmd As String, ByRef PI_CanCommit As Boolean,
                               ByRef PO_ErrMsg As String, Optional PI_KaisyaCd As String = "") As Integer
 
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
         Dim tu As Boolean = False       'TRANした場合Trueとする
         Dim strSql As String            'SQL文
         Dim rtnCode As Integer = -255   '関数戻り値
@@ -663,7 +663,7 @@ Public Class CLS_C02_HanbNdo
             If PI_KaisyaCd <> "" Then
                 strKaisyaCd = PI_KaisyaCd
             Else
-                strKaisyaCd = AppContext.gstrKaiCd
+                strKaisyaCd = FK01.gstrKaiCd
             End If
 
             ' The usage check runs before the transaction is begun. Any negative result ends
@@ -692,7 +692,7 @@ Public Class CLS_C02_HanbNdo
             If PI_CanCommit = True Then
                 'トランザクションの開始
                 iCan = Database.BeginTrans()
-                If iCan <> DbAccessDefs.Com01Err.Ok Then
+                If iCan <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -703,8 +703,8 @@ Public Class CLS_C02_HanbNdo
             ' exists still returns 0.
             iCan = Database.RunSql(strSql, iRowSize)
 
-            If iCan <> DbAccessDefs.Com01Err.Ok Then
-                If iCan = DbAccessDefs.Com01Err.LockErr Then
+            If iCan <> Com01Def.Com01Err.Ok Then
+                If iCan = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末で処理中のため、削除処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(販売年度マスタ　会社コード[" & strKaisyaCd & "]、決算年月日[" & PI_SetlYmd & "])"
                     rtnCode = -115
@@ -750,7 +750,7 @@ Public Class CLS_C02_HanbNdo
     Public Function FncLockMyRec(ByVal PI_KaisyaCd As String, ByVal PI_SetlYmd As String,
                                  ByRef PO_ErrMsg As String, Optional PI_OldCnter As Integer = -1) As Integer
 
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
         Dim strSql As String                'SQL分
         Dim wrtDs As DataSet = Nothing      'データセット(データ参照先)
         Dim rtnCode As Integer = -255       '関数戻り値
@@ -774,7 +774,7 @@ Public Class CLS_C02_HanbNdo
             iCan = Database.ExecuteAdapter(strSql, wrtDs, "")
 
             Select Case iCan
-                Case (DbAccessDefs.Com01Err.Ok)    '正常
+                Case (Com01Def.Com01Err.Ok)    '正常
                     '自レコードの存在およびカウンタのチェック
 
                     If PI_OldCnter <> -1 Then
@@ -793,7 +793,7 @@ Public Class CLS_C02_HanbNdo
 
                 ' Inv means the SELECT found no row. It is reported as deleted by another
                 ' terminal (-150).
-                Case (DbAccessDefs.Com01Err.Inv)
+                Case (Com01Def.Com01Err.Inv)
                     PO_ErrMsg = "他の端末により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(販売年度マスタ　会社コード[" & PI_KaisyaCd & "]、決算年月日[" & PI_SetlYmd & "])"
                     rtnCode = -150
@@ -801,7 +801,7 @@ Public Class CLS_C02_HanbNdo
 
                 ' A lock conflict gets its own message but still returns -255, the same as
                 ' every other failure here.
-                Case (DbAccessDefs.Com01Err.LockErr)
+                Case (Com01Def.Com01Err.LockErr)
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(販売年度マスタ　会社コード[" & PI_KaisyaCd & "]、決算年月日[" & PI_SetlYmd & "])"
                     Exit Try
@@ -845,7 +845,7 @@ Public Class CLS_C02_HanbNdo
     ''' <remarks></remarks>
     Public Function FncDeleteCheck(ByVal PI_KaisyaCd As String, ByVal PI_SetlYmd As String, ByRef PO_ErrMsg As String) As Integer
 
-        Dim iCan As DbAccessDefs.Com01Err
+        Dim iCan As Com01Def.Com01Err
         Dim wrtDs As DataSet = Nothing      'データセット(データ参照先)
         Dim strSql As String                'SQL分
         Dim rtnCode As Integer = -255       '関数戻り値
@@ -900,12 +900,12 @@ Public Class CLS_C02_HanbNdo
                 iCan = Database.ExecuteAdapter(strSql, wrtDs, "")
 
                 'ｴﾗｰﾁｪｯｸ
-                If iCan = DbAccessDefs.Com01Err.Ok Then
+                If iCan = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この販売年度は使用されているため削除できません" _
                                 & "(会社コード[" & PI_KaisyaCd & "]、決算年月日[" & PI_SetlYmd & "])"
                     Exit Try
 
-                ElseIf iCan <> DbAccessDefs.Com01Err.Inv Then
+                ElseIf iCan <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "使用チェックに失敗しました。" _
                                 & "(会社コード[" & PI_KaisyaCd & "]、決算年月日[" & PI_SetlYmd & "])"
                     Exit Try

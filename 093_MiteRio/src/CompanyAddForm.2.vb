@@ -7,7 +7,7 @@ Imports MiteRio.CtlDef
 Imports CompanyRepository
 
 Partial Public Class CompanyAddForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '表示中のパネルステップ
 
@@ -87,7 +87,7 @@ Partial Public Class CompanyAddForm
         Try
 
             'DBの排他制御用
-            Dim RtnCode As Integer = AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, strErrMessage)
+            Dim RtnCode As Integer = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMessage)
 
             If RtnCode < 0 Then
                 Exit Sub
@@ -112,7 +112,7 @@ Partial Public Class CompanyAddForm
 
     Private Sub FRM_C01_001_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Writes the closing entry to the operation log on every close, whatever the reason.
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
     End Sub
 
     ''' <summary>
@@ -434,7 +434,7 @@ Partial Public Class CompanyAddForm
                 ' Any day of 29 is refused, whatever the month.
                 If wkKessanMd.EndsWith("29") = True Then
                     strErrMessage = "29日の決算日は指定できません"
-                ElseIf wkKessanMd.EndsWith("30") = True AndAlso DateUtility.Com06_DDto99("2000" & wkKessanMd).EndsWith("99") = False Then
+                ElseIf wkKessanMd.EndsWith("30") = True AndAlso Com06.Com06_DDto99("2000" & wkKessanMd).EndsWith("99") = False Then
                     strErrMessage = txtKessanMd.Text & "は月末日ではありません。月末日を指定してください"
                 End If
             End If

@@ -3,7 +3,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class CompanyAddForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -58,9 +58,9 @@ Partial Public Class CompanyAddForm
             If cboCopyKaisya.Text = "" Then
                 ' Two stage labels without a copy source, three with one. Stage 2 is reached only
                 ' when a copy source is chosen, matching the third label.
-                m_frmSyori = New ProcessingDialog(Me, True, New String() {"会社データ登録中", "規定値のマスタを登録中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"会社データ登録中", "規定値のマスタを登録中"})
             Else
-                m_frmSyori = New ProcessingDialog(Me, True, New String() {"会社データ登録中", "規定値のマスタを登録中", "マスタ複写中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"会社データ登録中", "規定値のマスタを登録中", "マスタ複写中"})
             End If
 
             ' 自社コードを保持しておく
@@ -74,7 +74,7 @@ Partial Public Class CompanyAddForm
             sMD = sMD.Replace("日", "")
 
             ' 決算月の99形式を保持しておく
-            m_NewKessanMd99 = DateUtility.Com06_DDto99(Now.ToString("yyyy") & sMD).Substring(4, 4)
+            m_NewKessanMd99 = Com06.Com06_DDto99(Now.ToString("yyyy") & sMD).Substring(4, 4)
 
             ' 運用設定を取得（チェックボックスの状態によって色々）
             Call SetNew_UnyoSetting()
@@ -93,7 +93,7 @@ Partial Public Class CompanyAddForm
             typKaisya.FAXNO = Trim(FaxNumberBox.Text)
             typKaisya.MAIL = Trim(txtMail.Text)
             typKaisya.URL = Trim(txtUrl.Text)
-            typKaisya.INPMAN = AppContext.gstrInpMan : typKaisya.CNTER = 0
+            typKaisya.INPMAN = FK01.gstrInpMan : typKaisya.CNTER = 0
 
             ' 決算月がシステム日付の月日より後であれば前年を開始年度として扱う
             If sMD < Now.ToString("MMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo) Then
@@ -232,7 +232,7 @@ Partial Public Class CompanyAddForm
             ' rollback below still runs.
             Try
                 If Not m_frmSyori Is Nothing Then
-                    Call AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -649,32 +649,32 @@ Partial Public Class CompanyAddForm
         PO_hanb.Initialize()
 
         ' Set for the ordinary case; the leap-year branch below replaces it.
-        PO_hanb.SETL_YMD = DateUtility.Com06_DDto99(PI_Nen & PI_Md)
+        PO_hanb.SETL_YMD = Com06.Com06_DDto99(PI_Nen & PI_Md)
         PO_hanb.KISU = PI_kisu
         ' A closing day of 0228 is treated as month end. In a leap year of PI_Nen the period
         ' closes on 0229 and SETL_YMD set above is replaced.
         If PI_Md = "0228" Then
             '入力された年度が閏年の場合
-            If DateTime.IsLeapYear(DateUtility.Com06_ToDate(PI_Nen & "0101", False).Year) Then
+            If DateTime.IsLeapYear(Com06.Com06_ToDate(PI_Nen & "0101", False).Year) Then
                 ' In a leap year, 28 Feb plus one day is 29 Feb, and AddYears(-1) then clamps to
                 ' 28 Feb of the prior year. Adding two days lands on 1 Mar instead, so going back
                 ' a year gives 1 Mar of the prior year and the period runs 1 Mar to 29 Feb.
-                PO_hanb.FROM_YMD = DateUtility.Com06_ToDate(PI_Nen & PI_Md, DateUtility.DATESTR_TYPE.YMD).AddDays(2).AddYears(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                PO_hanb.FROM_YMD = Com06.Com06_ToDate(PI_Nen & PI_Md, Com06.DATESTR_TYPE.YMD).AddDays(2).AddYears(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                 PO_hanb.TO_YMD = PI_Nen & "0229"
-                PO_hanb.SETL_YMD = DateUtility.Com06_DDto99(PI_Nen & "0229")
+                PO_hanb.SETL_YMD = Com06.Com06_DDto99(PI_Nen & "0229")
             Else
-                PO_hanb.FROM_YMD = DateUtility.Com06_ToDate(PI_Nen & PI_Md, DateUtility.DATESTR_TYPE.YMD).AddDays(1).AddYears(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+                PO_hanb.FROM_YMD = Com06.Com06_ToDate(PI_Nen & PI_Md, Com06.DATESTR_TYPE.YMD).AddDays(1).AddYears(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
                 PO_hanb.TO_YMD = PI_Nen & PI_Md
             End If
 
         Else
             ' The period starts the day after the closing day, one year back. For 0331 it runs
             ' from 0401 of the previous year through 0331 of PI_Nen.
-            PO_hanb.FROM_YMD = DateUtility.Com06_ToDate(PI_Nen & PI_Md, DateUtility.DATESTR_TYPE.YMD).AddDays(1).AddYears(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            PO_hanb.FROM_YMD = Com06.Com06_ToDate(PI_Nen & PI_Md, Com06.DATESTR_TYPE.YMD).AddDays(1).AddYears(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             PO_hanb.TO_YMD = PI_Nen & PI_Md
         End If
 
-        Call AppContext.FK01_CalcNenkanMonSimYmd(PO_hanb.SETL_YMD, PO_hanb.FROM_YMD, sHanbStr, "")
+        Call FK01.FK01_CalcNenkanMonSimYmd(PO_hanb.SETL_YMD, PO_hanb.FROM_YMD, sHanbStr, "")
 
         ' Each of the twelve entries must be filled by the call above. One left Nothing makes
         ' ToString throw.

@@ -1,5 +1,5 @@
 Partial Public Class CompanyAddForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "Windows フォーム デザイナによって生成されたコード "
 

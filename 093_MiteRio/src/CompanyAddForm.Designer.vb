@@ -1,5 +1,5 @@
 Partial Class CompanyAddForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''デザイナー サポートに必要なメソッドです。このメソッドの内容を

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors.Fields
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class CompanyAddForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 現在のパネル

@@ -9,11 +9,11 @@ Imports System.Globalization
 ''' </summary>
 Public Class CompanyRepository
     Const C_CLASS_NAME As String = "CLS_M02_Kaisya"
-    Public Database As DbAccess
+    Public Database As Com01
     ''' <summary>
     ''' CompanyRepositoryクラスの初期化
     ''' </summary>
-    Public Sub New(ByRef PI_Com01 As DbAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         ' Every method uses Database without checking it, so a missing connection is refused here,
         ' once.
         If PI_Com01 Is Nothing Then
@@ -62,7 +62,7 @@ Public Class CompanyRepository
     ''' <param name="PO_ErrMsg">エラー時エラーメッセージ</param>
     ''' <returns>0=正常 15=該当データなし それ以外=異常</returns>
     Public Function GetKaisya(ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
-        Dim iRtn As DbAccessDefs.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim strSql As String
 
         ' Set before any work, so every Exit Function before the end and the Catch path return
@@ -86,7 +86,7 @@ Public Class CompanyRepository
             End If
             ' 15 means the query ran but found no row. Code 9999 never counts, because the SQL
             ' always excludes it.
-            If iRtn = DbAccessDefs.Com01Err.Inv Then
+            If iRtn = Com01Def.Com01Err.Inv Then
                 '該当データなし
                 GetKaisya = 15
                 Exit Function
@@ -109,7 +109,7 @@ Public Class CompanyRepository
     ''' <param name="PO_ErrMsg">エラー時エラーメッセージ</param>
     ''' <returns>0=正常 0以外=異常</returns>
     Public Function GetKaisya(ByRef PO_DataList As List(Of CompanyRecord), ByRef PO_ErrMsg As String) As Integer
-        Dim iRtn As DbAccessDefs.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim strSql As String
         Dim dsRead As DataSet = Nothing
         Dim dsWk As CompanyRecord
@@ -137,7 +137,7 @@ Public Class CompanyRepository
                 PO_ErrMsg = "会社マスタの読み込みに失敗しました。"
                 Exit Function
             End If
-            If iRtn = DbAccessDefs.Com01Err.Inv Then
+            If iRtn = Com01Def.Com01Err.Inv Then
                 '該当データなし
                 GetKaisya = 15
                 dsRead.Dispose()
@@ -205,7 +205,7 @@ Public Class CompanyRepository
     ''' <param name="PO_ErrMsg">エラー時エラーメッセージ</param>
     ''' <returns>0=正常 0以外=異常</returns>
     Public Function GetOneKaisya(ByRef PI_Cd As String, ByRef PO_Data As CompanyRecord, ByRef PO_ErrMsg As String) As Integer
-        Dim iRtn As DbAccessDefs.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim strSql As String
         Dim dsRead As DataSet = Nothing
 
@@ -226,7 +226,7 @@ Public Class CompanyRepository
                 PO_ErrMsg = "会社マスタの読み込みに失敗しました。"
                 Exit Function
             End If
-            If iRtn = DbAccessDefs.Com01Err.Inv Then
+            If iRtn = Com01Def.Com01Err.Inv Then
                 '該当データなし
                 GetOneKaisya = 15
                 dsRead.Dispose()
@@ -268,7 +268,7 @@ Public Class CompanyRepository
     ''' -255=異常
     ''' </returns>
     Public Function FncInsert(ByRef PI_AddStruct As CompanyRecord, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim iRtn As DbAccessDefs.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim bBegin As Boolean = False
         Dim strSql As String
 
@@ -302,29 +302,29 @@ Public Class CompanyRepository
             strSql &= "'" & Replace(PI_AddStruct.Code, "'", "''") & "', "
             ' Text fields are sent as N'' literals so that Japanese text reaches the column as
             ' Unicode. TAXINVOICE_NO and KOZA_CD are not.
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.Kana, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.Name, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.ShortName, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.POST_NO, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.ADR1, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.ADR2, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.TELNO, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.FAXNO, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.MAIL, False) & "', "
-            strSql &= "N'" & DateUtility.Com06_ForSql(PI_AddStruct.URL, False) & "', "
-            strSql &= "'" & DateUtility.Com06_ForSql(PI_AddStruct.TAXINVOICE_NO, False) & "', "
-            strSql &= "'" & DateUtility.Com06_ForSql(PI_AddStruct.KOZA_CD, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.Kana, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.Name, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.ShortName, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.POST_NO, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.ADR1, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.ADR2, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.TELNO, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.FAXNO, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.MAIL, False) & "', "
+            strSql &= "N'" & Com06.Com06_ForSql(PI_AddStruct.URL, False) & "', "
+            strSql &= "'" & Com06.Com06_ForSql(PI_AddStruct.TAXINVOICE_NO, False) & "', "
+            strSql &= "'" & Com06.Com06_ForSql(PI_AddStruct.KOZA_CD, False) & "', "
             ' An empty TRK_YMD or MNT_YMD takes the server time, so the timestamp does not depend
             ' on the terminal clock.
             If PI_AddStruct.TRK_YMD <> "" Then
                 strSql &= "'" & Replace(PI_AddStruct.TRK_YMD, "'", "''") & "', "
             Else
-                strSql &= " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"
+                strSql &= " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             If PI_AddStruct.MNT_YMD <> "" Then
                 strSql &= "'" & Replace(PI_AddStruct.MNT_YMD, "'", "''") & "', "
             Else
-                strSql &= " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"
+                strSql &= " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             strSql &= "'" & Replace(PI_AddStruct.INPMAN, "'", "''") & "', "
             ' A new row always starts with CNTER 0, whatever the structure holds.
@@ -347,20 +347,20 @@ Public Class CompanyRepository
             ' The key and lock cases must stay ahead of the catch-all "not Ok" case, or they would
             ' return -255 instead of -100 and -115.
             Select Case iRtn
-                Case DbAccessDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     '主キーエラー
                     '他の端末で同じキーをもつデータが登録されたため登録できませんでした
                     PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_AddStruct.Code & "])"
                     FncInsert = -100
                     Exit Function
-                Case DbAccessDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_AddStruct.Code & "])"
                     FncInsert = -115
                     Exit Function
-                Case Is <> DbAccessDefs.Com01Err.Ok
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "会社マスタの追加に失敗しました。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_AddStruct.Code & "])"
                     Exit Function
@@ -410,7 +410,7 @@ Public Class CompanyRepository
     ''' 自レコードは更新前にロックを行う
     ''' </remarks>
     Public Function FncUpdate(ByRef PI_UpdStruct As CompanyRecord, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim iRtn As DbAccessDefs.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim iKensu As Integer
         Dim bBegin As Boolean = False
         Dim strSql As String
@@ -432,22 +432,22 @@ Public Class CompanyRepository
             'SQL文の作成
             strSql = ""
             strSql = "UPDATE M02_KAISYA SET "
-            strSql &= " KAISYA_KM = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.Kana, False) & "', "
-            strSql &= " KAISYA_NM = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.Name, False) & "', "
-            strSql &= " KAISYA_RM = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.ShortName, False) & "', "
-            strSql &= " POST_NO = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.POST_NO, False) & "', "
-            strSql &= " ADR1 = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.ADR1, False) & "', "
-            strSql &= " ADR2 = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.ADR2, False) & "', "
-            strSql &= " TELNO = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.TELNO, False) & "', "
-            strSql &= " FAXNO = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.FAXNO, False) & "', "
-            strSql &= " MAIL = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.MAIL, False) & "', "
-            strSql &= " URL = N'" & DateUtility.Com06_ForSql(PI_UpdStruct.URL, False) & "', "
-            strSql &= " TAXINVOICE_NO = '" & DateUtility.Com06_ForSql(PI_UpdStruct.TAXINVOICE_NO, False) & "', "
+            strSql &= " KAISYA_KM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Kana, False) & "', "
+            strSql &= " KAISYA_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Name, False) & "', "
+            strSql &= " KAISYA_RM = N'" & Com06.Com06_ForSql(PI_UpdStruct.ShortName, False) & "', "
+            strSql &= " POST_NO = N'" & Com06.Com06_ForSql(PI_UpdStruct.POST_NO, False) & "', "
+            strSql &= " ADR1 = N'" & Com06.Com06_ForSql(PI_UpdStruct.ADR1, False) & "', "
+            strSql &= " ADR2 = N'" & Com06.Com06_ForSql(PI_UpdStruct.ADR2, False) & "', "
+            strSql &= " TELNO = N'" & Com06.Com06_ForSql(PI_UpdStruct.TELNO, False) & "', "
+            strSql &= " FAXNO = N'" & Com06.Com06_ForSql(PI_UpdStruct.FAXNO, False) & "', "
+            strSql &= " MAIL = N'" & Com06.Com06_ForSql(PI_UpdStruct.MAIL, False) & "', "
+            strSql &= " URL = N'" & Com06.Com06_ForSql(PI_UpdStruct.URL, False) & "', "
+            strSql &= " TAXINVOICE_NO = '" & Com06.Com06_ForSql(PI_UpdStruct.TAXINVOICE_NO, False) & "', "
             strSql &= " KOZA_CD = '" & Replace(PI_UpdStruct.KOZA_CD, "'", "''") & "', "
             If PI_UpdStruct.MNT_YMD <> "" Then
                 strSql &= " MNT_YMD = '" & Replace(PI_UpdStruct.MNT_YMD, "'", "''") & "', "
             Else
-                strSql &= " MNT_YMD = '" & AppContext.gcnnMain.GetSvrTime(False) & "',"
+                strSql &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             strSql &= " INPMAN = '" & Replace(PI_UpdStruct.INPMAN, "'", "''") & "', "
             ' Incrementing here is what makes other terminals still holding the old counter get
@@ -470,13 +470,13 @@ Public Class CompanyRepository
             iRtn = Database.RunSql(strSql, iKensu)
 
             Select Case iRtn
-                Case DbAccessDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_UpdStruct.Code & "])"
                     FncUpdate = -115
                     Exit Function
-                Case DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' Anything other than exactly one affected row is a failure. For example, if
                     ' the row disappeared after the lock, the result stays -255.
                     If iKensu <> 1 Then
@@ -484,7 +484,7 @@ Public Class CompanyRepository
                         PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_UpdStruct.Code & "])"
                         Exit Function
                     End If
-                Case Is <> DbAccessDefs.Com01Err.Ok
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "会社マスタの更新に失敗しました。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_UpdStruct.Code & "])"
                     Exit Function
@@ -506,7 +506,7 @@ Public Class CompanyRepository
         Finally
             ' Rolls back only a transaction this call began. A caller-owned transaction is left to
             ' the caller.
-            If FncUpdate <> DbAccessDefs.Com01Err.Ok And
+            If FncUpdate <> Com01Def.Com01Err.Ok And
                 PI_CanCommit And bBegin = True Then
                 '処理失敗、単独更新で、トランザクション中の場合
                 Database.RollBack()
@@ -527,7 +527,7 @@ Public Class CompanyRepository
     ''' -255=異常
     ''' </returns>
     Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
-        Dim iRtn As DbAccessDefs.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim bBegin As Boolean = False
         Dim strSql As String
 
@@ -553,14 +553,14 @@ Public Class CompanyRepository
             iRtn = Database.RunSql(strSql)
 
             Select Case iRtn
-                Case DbAccessDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他の端末で処理中のため、削除処理ができませんでした。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_Cd & "])"
                     FncDelete = -115
                     Exit Function
-                Case DbAccessDefs.Com01Err.Ok
-                Case Is <> DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "会社マスタの削除に失敗しました。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_Cd & "])"
                     Exit Function
@@ -602,7 +602,7 @@ Public Class CompanyRepository
     ''' <remarks>主キーによる検索でロックを行うため該当データは１件
     ''' </remarks>
     Public Function FncLockMyRec(ByVal PI_Cd As String, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
-        Dim iRtn As DbAccessDefs.Com01Err
+        Dim iRtn As Com01Def.Com01Err
         Dim strSql As String
         Dim dsRead As DataSet = Nothing
 
@@ -619,18 +619,18 @@ Public Class CompanyRepository
             dsRead = New DataSet
             iRtn = Database.ExecuteAdapter(strSql, dsRead)
             Select Case iRtn
-                Case DbAccessDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロックエラー
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_Cd & "])"
                     Exit Function
-                Case DbAccessDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'データ削除されていた
                     PO_ErrMsg = "他の端末により削除されています。"
                     PO_ErrMsg &= "(会社マスタ　会社コード[" & PI_Cd & "])"
                     FncLockMyRec = -150
                     Exit Function
-                Case DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' -1 disables the check. For example, if the caller read CNTER 3 and the row
                     ' now holds 4, the result is -100.
                     If PI_OldCnter <> -1 Then

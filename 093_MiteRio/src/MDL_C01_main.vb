@@ -5,7 +5,7 @@ Module MDL_C01_Main
     '-- PG識別子
     Public Const C_PG_ID As String = "C01"
 
-    Public m_frmSyori As ProcessingDialog = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     '-- マスタ帳票 
     Public Const C_MSTNM_TOKSK As String = "得意先マスタ"
@@ -125,8 +125,8 @@ Module MDL_C01_Main
             ' This must run before any window is created, so it precedes building the form.
             System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
-            AppContext.gstrPgID = C_PG_ID
-            RtnCode = AppContext.FK01_Initialize(True, LogMSG)
+            FK01.gstrPgID = C_PG_ID
+            RtnCode = FK01.FK01_Initialize(True, LogMSG)
             If Not (RtnCode.Equals(0)) Then
                 'システム情報がない場合はエラーとする
                 MessageBox.Show(LogMSG, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -136,7 +136,7 @@ Module MDL_C01_Main
                 Exit Sub
             End If
 
-            Call AppContext.FK01_WriteOpeLog("起動", "")
+            Call FK01.FK01_WriteOpeLog("起動", "")
 
 
             Dim frm As CompanyAddForm = New CompanyAddForm
@@ -150,7 +150,7 @@ Module MDL_C01_Main
             End If
 
             'FK01 終了処理
-            Call AppContext.FK01_Finalize()
+            Call FK01.FK01_Finalize()
 
 
         Catch ex As Exception

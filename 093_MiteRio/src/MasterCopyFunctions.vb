@@ -166,9 +166,9 @@ Module MasterCopyFunctions
 
             ds = New DataSet
             Select Case gcnnMain.ExecuteAdapter(Sqlstr.ToString, ds, "")
-                Case DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     m_DefMstCd.SOUKO_CD = ds.Tables(0).Rows(0).Item("SOUKO_CD").ToString
-                Case DbAccessDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "倉庫ｺｰﾄﾞの規定値が登録されていません"
                     ' 15 tells the caller the template lacks a default, as against -255 for a
                     ' failed read.
@@ -189,9 +189,9 @@ Module MasterCopyFunctions
 
             ds = New DataSet
             Select Case gcnnMain.ExecuteAdapter(Sqlstr.ToString, ds, "")
-                Case DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     m_DefMstCd.KAISYU_CD = ds.Tables(0).Rows(0).Item("KAISYU_CD").ToString
-                Case DbAccessDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "回収ｺｰﾄﾞの規定値が登録されていません"
                     lRet = 15
                     Exit Try
@@ -211,9 +211,9 @@ Module MasterCopyFunctions
 
             ds = New DataSet
             Select Case gcnnMain.ExecuteAdapter(Sqlstr.ToString, ds, "")
-                Case DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     m_DefMstCd.JIGYO_CD = ds.Tables(0).Rows(0).Item("JIGYOU_CD").ToString
-                Case DbAccessDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "事業所ｺｰﾄﾞの規定値が登録されていません"
                     lRet = 15
                     Exit Try
@@ -232,9 +232,9 @@ Module MasterCopyFunctions
 
             ds = New DataSet
             Select Case gcnnMain.ExecuteAdapter(Sqlstr.ToString, ds, "")
-                Case DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     m_DefMstCd.BUKA_CD = ds.Tables(0).Rows(0).Item("BUKA_CD").ToString
-                Case DbAccessDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "部課ｺｰﾄﾞの規定値が登録されていません"
                     lRet = 15
                     Exit Try
@@ -254,9 +254,9 @@ Module MasterCopyFunctions
 
             ds = New DataSet
             Select Case gcnnMain.ExecuteAdapter(Sqlstr.ToString, ds, "")
-                Case DbAccessDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     m_DefMstCd.TANTO_CD = ds.Tables(0).Rows(0).Item("TAN_CD").ToString
-                Case DbAccessDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "担当者ｺｰﾄﾞの規定値が登録されていません"
                     lRet = 15
                     Exit Try

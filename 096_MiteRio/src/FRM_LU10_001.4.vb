@@ -42,7 +42,7 @@ Partial Public Class FRM_LU10_001
             End If
             ds = New DataSet()
             nDb = gcnnMain.ExecuteAdapter(strSql, ds, "")
-            If nDb <> Com01Def.Com01Err.Suc Then
+            If nDb <> Com01Def.Com01Err.Ok Then
                 ' Inv from ExecuteAdapter is reported as 15, the no-data code in the header, and
                 ' gets no message; any other failure gets the read-failure message.
                 If nDb = Com01Def.Com01Err.Inv Then

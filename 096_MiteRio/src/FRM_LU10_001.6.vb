@@ -232,7 +232,7 @@ Partial Public Class FRM_LU10_001
 
             ' Com01Err.Inv returns 15 without a message; any other failure returns -255 with a
             ' message.
-            If err <> Com01Def.Com01Err.Suc Then
+            If err <> Com01Def.Com01Err.Ok Then
                 If err = Com01Def.Com01Err.Inv Then
                     intRtn = 15
                     Return intRtn
@@ -335,7 +335,7 @@ Partial Public Class FRM_LU10_001
 
             Dim ds As New DataSet
             err = gcnnMain.ExecuteAdapter(sql.ToString, ds, "")
-            If err <> Com01Def.Com01Err.Suc Then
+            If err <> Com01Def.Com01Err.Ok Then
                 If err = Com01Def.Com01Err.Inv Then
                     intRtn = 15
                 Else

@@ -84,7 +84,7 @@ Public Class CLS_M28_Buka
 #End Region
 
 #Region "変数定義"
-    Public Database As DatabaseAccess                       'DatabaseAccessクラスオブジェクト変数
+    Public Database As Com01                       'DatabaseAccessクラスオブジェクト変数
     ''' <summary>
     ''' Every FncMakeSqlRead call reads this. Callers set it before GetBuka, and GetOneBuka replaces
     ''' it.
@@ -114,7 +114,7 @@ Public Class CLS_M28_Buka
     ''' <summary>
     ''' PI_Com01 is required and Nothing throws here; no later method checks Database again.
     ''' </summary>
-    Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Sub New(ByRef PI_Com01 As Com01)
 
         If PI_Com01 Is Nothing Then
             Throw New Exception(C_CLASS_NAME & "初期化エラー  PI_Com01がNothingです")
@@ -137,7 +137,7 @@ Public Class CLS_M28_Buka
                            , ByRef PO_ErrMsg As String) As Integer
         Dim RtCode As Int32 = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
         Dim Ds As DataSet = Nothing
         Dim Struct As gtypBuka
@@ -161,12 +161,12 @@ Public Class CLS_M28_Buka
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
             ' A result below Ok is a failure. Inv is tested after it and returns 15 for an empty
             ' result.
-            If SQLCom < DatabaseDefinitions.Com01Err.Ok Then
+            If SQLCom < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "部課マスタの読み込みに失敗しました。"
                 Exit Try
             End If
 
-            If SQLCom = DatabaseDefinitions.Com01Err.Inv Then
+            If SQLCom = Com01Def.Com01Err.Inv Then
                 RtCode = 15
                 Ds.Dispose()
                 ' Set to Nothing so the Finally block skips it.
@@ -242,7 +242,7 @@ Public Class CLS_M28_Buka
                            , ByRef PO_ErrMsg As String) As Integer
         Dim RtCode As Int32 = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
 
         Try
@@ -256,12 +256,12 @@ Public Class CLS_M28_Buka
             Sql = FncMakeSqlRead()
 
             SQLCom = Database.ExecuteAdapter(Sql, PO_Ds, PI_TableNm)
-            If SQLCom < DatabaseDefinitions.Com01Err.Ok Then
+            If SQLCom < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "部課マスタの読み込みに失敗しました。"
                 Exit Try
             End If
 
-            If SQLCom = DatabaseDefinitions.Com01Err.Inv Then
+            If SQLCom = Com01Def.Com01Err.Inv Then
                 RtCode = 15
                 Exit Try
             End If
@@ -318,60 +318,60 @@ Public Class CLS_M28_Buka
             ' Every optional condition ends in AND. The company condition added last closes the
             ' chain, so it has to stay last and stay unconditional.
             If .CodeFrom <> "" Then
-                Sql += " BK.BUKA_CD >= '" & SqlEscaper.Com06_ForSql(.CodeFrom, False) & "' AND "
+                Sql += " BK.BUKA_CD >= '" & Com06.Com06_ForSql(.CodeFrom, False) & "' AND "
             End If
 
             If .CodeTo <> "" Then
-                Sql += " BK.BUKA_CD <= '" & SqlEscaper.Com06_ForSql(.CodeTo, False) & "' AND "
+                Sql += " BK.BUKA_CD <= '" & Com06.Com06_ForSql(.CodeTo, False) & "' AND "
             End If
 
             If .Cd_Not <> "" Then
-                Sql += " BK.BUKA_CD <> '" & SqlEscaper.Com06_ForSql(.Cd_Not, False) & "' AND "
+                Sql += " BK.BUKA_CD <> '" & Com06.Com06_ForSql(.Cd_Not, False) & "' AND "
             End If
 
             If .Nm_Like <> "" Then
-                Sql += " BK.BUKA_NM LIKE '%" & SqlEscaper.Com06_ForSql(.Nm_Like, False) & "%' AND "
+                Sql += " BK.BUKA_NM LIKE '%" & Com06.Com06_ForSql(.Nm_Like, False) & "%' AND "
             End If
 
             If .Rm_Like <> "" Then
-                Sql += " BK.BUKA_RM LIKE '%" & SqlEscaper.Com06_ForSql(.Rm_Like, False) & "%' AND "
+                Sql += " BK.BUKA_RM LIKE '%" & Com06.Com06_ForSql(.Rm_Like, False) & "%' AND "
             End If
 
             If .BusinessCode <> "" Then
-                Sql += " BK.JIGYOU_CD = '" & SqlEscaper.Com06_ForSql(.BusinessCode, False) & "' AND "
+                Sql += " BK.JIGYOU_CD = '" & Com06.Com06_ForSql(.BusinessCode, False) & "' AND "
             End If
 
             If .YayoiDepartment <> "" Then
-                Sql += " BK.YAYOI_BMN = '" & SqlEscaper.Com06_ForSql(.YayoiDepartment, False) & "' AND "
+                Sql += " BK.YAYOI_BMN = '" & Com06.Com06_ForSql(.YayoiDepartment, False) & "' AND "
             End If
 
             If .BugyoDepartment <> "" Then
-                Sql += " BK.BUGYO_BMN = '" & SqlEscaper.Com06_ForSql(.BugyoDepartment, False) & "' AND "
+                Sql += " BK.BUGYO_BMN = '" & Com06.Com06_ForSql(.BugyoDepartment, False) & "' AND "
             End If
 
             If .DaijinBmn <> "" Then
-                Sql += " BK.DAIJIN_BMN = '" & SqlEscaper.Com06_ForSql(.DaijinBmn, False) & "' AND "
+                Sql += " BK.DAIJIN_BMN = '" & Com06.Com06_ForSql(.DaijinBmn, False) & "' AND "
             End If
 
             ' Dates are compared as the strings given; no format conversion happens here.
             If .TrkDate1 <> "" Then
-                Sql += " BK.TRK_YMD >= '" & SqlEscaper.Com06_ForSql(.TrkDate1, False) & "' AND "
+                Sql += " BK.TRK_YMD >= '" & Com06.Com06_ForSql(.TrkDate1, False) & "' AND "
             End If
 
             If .TrkDate2 <> "" Then
-                Sql += " BK.TRK_YMD <= '" & SqlEscaper.Com06_ForSql(.TrkDate2, False) & "' AND "
+                Sql += " BK.TRK_YMD <= '" & Com06.Com06_ForSql(.TrkDate2, False) & "' AND "
             End If
 
             If .MntDate1 <> "" Then
-                Sql += " BK.MNT_YMD >= '" & SqlEscaper.Com06_ForSql(.MntDate1, False) & "' AND "
+                Sql += " BK.MNT_YMD >= '" & Com06.Com06_ForSql(.MntDate1, False) & "' AND "
             End If
 
             If .MntDate2 <> "" Then
-                Sql += " BK.MNT_YMD <= '" & SqlEscaper.Com06_ForSql(.MntDate2, False) & "' AND "
+                Sql += " BK.MNT_YMD <= '" & Com06.Com06_ForSql(.MntDate2, False) & "' AND "
             End If
 
             If .Inpman <> "" Then
-                Sql += " BK.INPMAN = '" & SqlEscaper.Com06_ForSql(.Inpman, False) & "' AND "
+                Sql += " BK.INPMAN = '" & Com06.Com06_ForSql(.Inpman, False) & "' AND "
             End If
 
             If .Cnter <> -1 Then
@@ -379,7 +379,7 @@ Public Class CLS_M28_Buka
             End If
 
             ' Every read is limited to the company in AppContext.gstrKaiCd.
-            Sql += " BK.KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            Sql += " BK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             'ソート
             Select Case .Junjo
@@ -413,7 +413,7 @@ Public Class CLS_M28_Buka
 
         Dim RtCode As Int32 = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
         Dim Ds As DataSet = Nothing
 
@@ -435,12 +435,12 @@ Public Class CLS_M28_Buka
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
-            If SQLCom < DatabaseDefinitions.Com01Err.Ok Then
+            If SQLCom < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "部課マスタの読み込みに失敗しました。"
                 Exit Try
             End If
 
-            If SQLCom = DatabaseDefinitions.Com01Err.Inv Then
+            If SQLCom = Com01Def.Com01Err.Inv Then
                 RtCode = 15
                 Ds.Dispose()
                 Ds = Nothing
@@ -483,7 +483,7 @@ Public Class CLS_M28_Buka
 
         Dim RtCode As Int32 = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim SQL As String = ""
         Dim bTransStarted As Boolean = False
 
@@ -494,7 +494,7 @@ Public Class CLS_M28_Buka
             'トランザクション開始
             If PI_CanCommit Then
                 SQLCom = Database.BeginTrans()
-                If SQLCom <> DatabaseDefinitions.Com01Err.Ok Then
+                If SQLCom <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -517,47 +517,47 @@ Public Class CLS_M28_Buka
             SQL += " INPMAN, "
             SQL += " CNTER "
             SQL += ") VALUES ("
-            SQL += "'" & AppContext.gstrKaiCd & "', "                                         '会社コード
-            SQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Code, False) & "', "            '部課コード
+            SQL += "'" & FK01.gstrKaiCd & "', "                                         '会社コード
+            SQL += "'" & Com06.Com06_ForSql(PI_AddStruct.Code, False) & "', "            '部課コード
             ' The N prefix passes the text as Unicode, so Japanese names are not converted through
             ' the server's code page.
-            SQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Name, False) & "', "           '部課名
-            SQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Remark, False) & "', "         '部課略名
-            SQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.BusinessCode, False) & "', "    '事業所コード
-            SQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.YayoiDepartment, False) & "', "    '弥生部門
-            SQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.BugyoDepartment, False) & "', "     '奉行部門
-            SQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.DAIJIN_BMN, False) & "', "          '大臣部門
+            SQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.Name, False) & "', "           '部課名
+            SQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.Remark, False) & "', "         '部課略名
+            SQL += "'" & Com06.Com06_ForSql(PI_AddStruct.BusinessCode, False) & "', "    '事業所コード
+            SQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.YayoiDepartment, False) & "', "    '弥生部門
+            SQL += "'" & Com06.Com06_ForSql(PI_AddStruct.BugyoDepartment, False) & "', "     '奉行部門
+            SQL += "'" & Com06.Com06_ForSql(PI_AddStruct.DAIJIN_BMN, False) & "', "          '大臣部門
             ' A blank registration or update date is filled from GetSvrTime rather than taken from
             ' the caller.
             If Not PI_AddStruct.RegisteredDate = "" Then
-                SQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "  '登録日時
+                SQL += "'" & Com06.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "  '登録日時
             Else
-                SQL += " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"                        '登録日時 (SQLサーバー日付3/21追加)
+                SQL += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"                        '登録日時 (SQLサーバー日付3/21追加)
             End If
             If Not PI_AddStruct.UpdatedDate = "" Then
-                SQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.UpdatedDate, False) & "', "     '更新日時
+                SQL += "'" & Com06.Com06_ForSql(PI_AddStruct.UpdatedDate, False) & "', "     '更新日時
             Else
-                SQL += " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"                        '更新日時 (SQLサーバー日付3/21追加)
+                SQL += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"                        '更新日時 (SQLサーバー日付3/21追加)
             End If
-            SQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "              '入力者
+            SQL += "'" & Com06.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "              '入力者
             SQL += "0 "                                             'カウンタ
             SQL += ") "
 
             SQLCom = Database.RunSql(SQL, Hsns)
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     PO_ErrMsg = "他の端末で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(部課マスタ　部課コード[" & PI_AddStruct.Code & "])"
                     RtCode = -100
                     Exit Try
 
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(部課マスタ　部課コード[" & PI_AddStruct.Code & "])"
                     RtCode = -115
                     Exit Try
 
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理なし
 
                 Case Else
@@ -602,7 +602,7 @@ Public Class CLS_M28_Buka
 
         Dim RtCode As Int32 = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim SQL As String = ""
         Dim bTransStarted As Boolean = False
 
@@ -614,7 +614,7 @@ Public Class CLS_M28_Buka
             'トランザクション開始
             If PI_CanCommit Then
                 SQLCom = Database.BeginTrans()
-                If SQLCom <> DatabaseDefinitions.Com01Err.Ok Then
+                If SQLCom <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -631,35 +631,35 @@ Public Class CLS_M28_Buka
             '更新処理
             SQL = ""
             SQL = "UPDATE M28_BUKA SET "
-            SQL += " BUKA_NM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Name, False) & "', "                   '部課名
-            SQL += " BUKA_RM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Remark, False) & "', "                 '部課略名
-            SQL += " JIGYOU_CD = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.BusinessCode, False) & "', "          '事業所コード
-            SQL += " YAYOI_BMN = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.YayoiDepartment, False) & "', "      '弥生部門
-            SQL += " BUGYO_BMN = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.BugyoDepartment, False) & "', "       '奉行部門
-            SQL += " DAIJIN_BMN = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.DAIJIN_BMN, False) & "', "           '大臣部門
+            SQL += " BUKA_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Name, False) & "', "                   '部課名
+            SQL += " BUKA_RM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Remark, False) & "', "                 '部課略名
+            SQL += " JIGYOU_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.BusinessCode, False) & "', "          '事業所コード
+            SQL += " YAYOI_BMN = N'" & Com06.Com06_ForSql(PI_UpdStruct.YayoiDepartment, False) & "', "      '弥生部門
+            SQL += " BUGYO_BMN = '" & Com06.Com06_ForSql(PI_UpdStruct.BugyoDepartment, False) & "', "       '奉行部門
+            SQL += " DAIJIN_BMN = '" & Com06.Com06_ForSql(PI_UpdStruct.DAIJIN_BMN, False) & "', "           '大臣部門
             If Not PI_UpdStruct.UpdatedDate = "" Then
-                SQL += " MNT_YMD = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.UpdatedDate, False) & "', "         '更新日時
+                SQL += " MNT_YMD = '" & Com06.Com06_ForSql(PI_UpdStruct.UpdatedDate, False) & "', "         '更新日時
             Else
-                SQL += " MNT_YMD = '" & AppContext.gcnnMain.GetSvrTime(False) & "',"                             '更新日時 (SQLサーバー日付3/21追加)
+                SQL += " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"                             '更新日時 (SQLサーバー日付3/21追加)
             End If
-            SQL += " INPMAN = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "                   '入力者
+            SQL += " INPMAN = '" & Com06.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "                   '入力者
             ' Raising the counter on every update is what lets the check in FncLockMyRec reject
             ' edits based on an older read. The WHERE clause does not compare the counter itself;
             ' that rests on the lock taken above.
             SQL += " CNTER = (CNTER + 1) "                                                 'カウンタ
             SQL += "WHERE "
-            SQL += " BUKA_CD = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
-            SQL += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            SQL += " BUKA_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
+            SQL += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             SQLCom = Database.RunSql(SQL, Hsns)
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(部課マスタ　部課コード[" & PI_UpdStruct.Code & "])"
                     RtCode = -115
                     Exit Try
 
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "部課マスタの更新に失敗しました。"
@@ -708,7 +708,7 @@ Public Class CLS_M28_Buka
 
         Dim RtCode As Int32 = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim SQL As String = ""
         Dim bTransStarted As Boolean = False
         Dim Hsns As Integer = 0
@@ -733,7 +733,7 @@ Public Class CLS_M28_Buka
             'トランザクション開始
             If PI_CanCommit Then
                 SQLCom = Database.BeginTrans()
-                If SQLCom <> DatabaseDefinitions.Com01Err.Ok Then
+                If SQLCom <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -753,18 +753,18 @@ Public Class CLS_M28_Buka
             SQL = ""
             SQL = "DELETE FROM M28_BUKA "
             SQL += "WHERE "
-            SQL += " BUKA_CD = '" & SqlEscaper.Com06_ForSql(PI_Cd, False) & "' AND "
-            SQL += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            SQL += " BUKA_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
+            SQL += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             SQLCom = Database.RunSql(SQL, Hsns)
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg = PO_ErrMsg & "(部課マスタ　部課コード[" & PI_Cd & "])"
                     RtCode = -115
                     Exit Try
 
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                 Case Else
                     PO_ErrMsg = "部課マスタの更新に失敗しました。"
@@ -805,7 +805,7 @@ Public Class CLS_M28_Buka
         Dim Ds As DataSet = Nothing
         Dim RtCode As Int32 = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
 
         Try
@@ -816,18 +816,18 @@ Public Class CLS_M28_Buka
             ' transaction the lock is released as soon as this statement ends.
             Sql = "SELECT CNTER FROM M28_BUKA WITH (UPDLOCK) "
             Sql += "WHERE "
-            Sql += " BUKA_CD = '" & SqlEscaper.Com06_ForSql(PI_Cd, False) & "' AND "
-            Sql += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            Sql += " BUKA_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
+            Sql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
 
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(部課マスタ　部課コード[" & PI_Cd & "])"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'ロックカウンタが異なっているかチェック
                     If PI_OldCnter <> -1 Then
                         If CInt(Ds.Tables(0).Rows(0).Item("CNTER")) <> PI_OldCnter Then
@@ -838,7 +838,7 @@ Public Class CLS_M28_Buka
                         End If
                     End If
 
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(部課マスタ　部課コード[" & PI_Cd & "])"
                     RtCode = -150
@@ -883,7 +883,7 @@ Public Class CLS_M28_Buka
         Dim Ds As DataSet = Nothing
         Dim RtCode As Integer = -255
 
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
         Dim DelSyori As New List(Of typDelCheck)
         Dim DelSyoriOne As New typDelCheck
@@ -919,20 +919,20 @@ Public Class CLS_M28_Buka
                 ' is escaped.
                 Sql = "SELECT " & DelSyori(i).ColNm & " " _
                     & "FROM " & DelSyori(i).TableName & " " _
-                    & "WHERE " & DelSyori(i).ColNm & " = '" & SqlEscaper.Com06_ForSql(PI_DelCd, False) & "' "
-                Sql += " AND KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+                    & "WHERE " & DelSyori(i).ColNm & " = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' "
+                Sql += " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                 Ds = New DataSet
                 SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
                 ' Ok means a row was found, so the scan stops at the first table that uses the
                 ' code. Inv means no row, and the scan moves on to the next table.
-                If SQLCom = DatabaseDefinitions.Com01Err.Ok Then
+                If SQLCom = Com01Def.Com01Err.Ok Then
                     '部課コードが使用されている
                     PO_ErrMsg = "この部課は使用されているため削除できません(" _
                               & DelSyori(i).TableLabel & "　部課コード[" & PI_DelCd & "])"
                     Exit Try
 
-                ElseIf SQLCom <> DatabaseDefinitions.Com01Err.Inv Then
+                ElseIf SQLCom <> Com01Def.Com01Err.Inv Then
                     '異常終了
                     PO_ErrMsg = DelSyori(i).TableLabel & "での使用チェックに失敗しました" _
                               & "(部課コード[" & PI_DelCd & "])"
@@ -968,7 +968,7 @@ Public Class CLS_M28_Buka
 
         Dim Ds As DataSet = Nothing
         Dim RtCode As Integer = -255
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
 
         Try
@@ -978,14 +978,14 @@ Public Class CLS_M28_Buka
             '登録前の値取得
             Sql = ""
             Sql += "SELECT YAYOI_BMN FROM M28_BUKA WHERE "
-            Sql += " BUKA_CD = '" & SqlEscaper.Com06_ForSql(PI_BukaCd, False) & "' AND "
-            Sql += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            Sql += " BUKA_CD = '" & Com06.Com06_ForSql(PI_BukaCd, False) & "' AND "
+            Sql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
 
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' If the stored value equals the input after trimming, the check passes
                     ' without a search. A value left unchanged is therefore accepted even if other
                     ' departments share it. A code that is not registered yet (Inv) falls through
@@ -994,7 +994,7 @@ Public Class CLS_M28_Buka
                         RtCode = 0
                         Exit Try
                     End If
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                 'データは存在しない
                 Case Else
                     '異常終了
@@ -1010,24 +1010,24 @@ Public Class CLS_M28_Buka
             Sql += "FROM "
             Sql += " M28_BUKA "
             Sql += "WHERE "
-            Sql += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' AND "
+            Sql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
             ' Excluding the department itself lets an update keep its own value. ORDER BY makes
             ' the reported conflict the lowest department code.
-            Sql += " BUKA_CD <> '" & SqlEscaper.Com06_ForSql(PI_BukaCd, False) & "' AND "
+            Sql += " BUKA_CD <> '" & Com06.Com06_ForSql(PI_BukaCd, False) & "' AND "
             ' A blank PI_Bmn is searched like any other value, so it matches departments whose
             ' column is blank.
-            Sql += " YAYOI_BMN = '" & SqlEscaper.Com06_ForSql(PI_Bmn, False) & "' "
+            Sql += " YAYOI_BMN = '" & Com06.Com06_ForSql(PI_Bmn, False) & "' "
             Sql += "ORDER BY BUKA_CD "
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
 
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_SiyoBukaCdRm = CStr(Ds.Tables(0).Rows(0).Item("BUKA_CD")) & " : " & CStr(Ds.Tables(0).Rows(0).Item("BUKA_RM"))
                     RtCode = -100
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'データは存在しない
                     RtCode = 0
                 Case Else
@@ -1063,7 +1063,7 @@ Public Class CLS_M28_Buka
 
         Dim Ds As DataSet = Nothing
         Dim RtCode As Integer = -255
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
 
         Try
@@ -1073,19 +1073,19 @@ Public Class CLS_M28_Buka
             '登録前の値取得
             Sql = ""
             Sql += "SELECT BUGYO_BMN FROM M28_BUKA WHERE "
-            Sql += " BUKA_CD = '" & SqlEscaper.Com06_ForSql(PI_BukaCd, False) & "' AND "
-            Sql += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            Sql += " BUKA_CD = '" & Com06.Com06_ForSql(PI_BukaCd, False) & "' AND "
+            Sql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
 
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     If PI_Bmn.Trim = CStr(Ds.Tables(0).Rows(0).Item("BUGYO_BMN")).Trim Then
                         RtCode = 0
                         Exit Try
                     End If
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                 'データは存在しない
                 Case Else
                     '異常終了
@@ -1101,20 +1101,20 @@ Public Class CLS_M28_Buka
             Sql += "FROM "
             Sql += " M28_BUKA "
             Sql += "WHERE "
-            Sql += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' AND "
-            Sql += " BUKA_CD <> '" & SqlEscaper.Com06_ForSql(PI_BukaCd, False) & "' AND "
-            Sql += " BUGYO_BMN = '" & SqlEscaper.Com06_ForSql(PI_Bmn, False) & "' "
+            Sql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
+            Sql += " BUKA_CD <> '" & Com06.Com06_ForSql(PI_BukaCd, False) & "' AND "
+            Sql += " BUGYO_BMN = '" & Com06.Com06_ForSql(PI_Bmn, False) & "' "
             Sql += "ORDER BY BUKA_CD "
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
 
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_SiyoBukaCdRm = CStr(Ds.Tables(0).Rows(0).Item("BUKA_CD")) & " : " & CStr(Ds.Tables(0).Rows(0).Item("BUKA_RM"))
                     RtCode = -100
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'データは存在しない
                     RtCode = 0
                 Case Else
@@ -1150,7 +1150,7 @@ Public Class CLS_M28_Buka
 
         Dim Ds As DataSet = Nothing
         Dim RtCode As Integer = -255
-        Dim SQLCom As DatabaseDefinitions.Com01Err = DatabaseDefinitions.Com01Err.Ok
+        Dim SQLCom As Com01Def.Com01Err = Com01Def.Com01Err.Ok
         Dim Sql As String = ""
 
         Try
@@ -1160,19 +1160,19 @@ Public Class CLS_M28_Buka
             '登録前の値取得
             Sql = ""
             Sql += "SELECT DAIJIN_BMN FROM M28_BUKA WHERE "
-            Sql += " BUKA_CD = '" & SqlEscaper.Com06_ForSql(PI_BukaCd, False) & "' AND "
-            Sql += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            Sql += " BUKA_CD = '" & Com06.Com06_ForSql(PI_BukaCd, False) & "' AND "
+            Sql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
 
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     If PI_Bmn.Trim = CStr(Ds.Tables(0).Rows(0).Item("DAIJIN_BMN")).Trim Then
                         RtCode = 0
                         Exit Try
                     End If
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                 'データは存在しない
                 Case Else
                     '異常終了
@@ -1188,20 +1188,20 @@ Public Class CLS_M28_Buka
             Sql += "FROM "
             Sql += " M28_BUKA "
             Sql += "WHERE "
-            Sql += " KAISYA_CD = '" & AppContext.gstrKaiCd & "' AND "
-            Sql += " BUKA_CD <> '" & SqlEscaper.Com06_ForSql(PI_BukaCd, False) & "' AND "
-            Sql += " DAIJIN_BMN = '" & SqlEscaper.Com06_ForSql(PI_Bmn, False) & "' "
+            Sql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
+            Sql += " BUKA_CD <> '" & Com06.Com06_ForSql(PI_BukaCd, False) & "' AND "
+            Sql += " DAIJIN_BMN = '" & Com06.Com06_ForSql(PI_Bmn, False) & "' "
             Sql += "ORDER BY BUKA_CD "
 
             Ds = New DataSet
             SQLCom = Database.ExecuteAdapter(Sql, Ds, "")
 
             Select Case SQLCom
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_SiyoBukaCdRm = CStr(Ds.Tables(0).Rows(0).Item("BUKA_CD")) & " : " & CStr(Ds.Tables(0).Rows(0).Item("BUKA_RM"))
                     RtCode = -100
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     'データは存在しない
                     RtCode = 0
                 Case Else

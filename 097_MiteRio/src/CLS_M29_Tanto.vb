@@ -2,7 +2,7 @@ Option Explicit On
 Public Class CLS_M29_Tanto
     Private Const C_CLASS_NAME As String = "CLS_M29_Tanto"
 
-    Public Database As DatabaseAccess
+    Public Database As Com01
 
     Public Structure gtypTanto
         Dim Code As String          '担当者CD
@@ -87,7 +87,7 @@ Public Class CLS_M29_Tanto
     End Structure
     Public m_Joken As gtypSearch
 
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then
             Throw New Exception("CLS_M29_Tanto初期化エラー  PI_Com01がNothingです")
         End If
@@ -98,7 +98,7 @@ Public Class CLS_M29_Tanto
     ''' <summary>該当マスタの内容をリストに取得する(構造体配列利用)</summary>
     Public Function GetTanto(ByRef PO_DataList As List(Of gtypTanto), ByRef PO_ErrMsg As String) As Integer
 
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String
         Dim dtsData As DataSet = Nothing
         Dim ii As Integer
@@ -129,7 +129,7 @@ Public Class CLS_M29_Tanto
                 Exit Try
             End If
             ''検索結果０件
-            If Com01Err = DatabaseDefinitions.Com01Err.Inv Then
+            If Com01Err = Com01Def.Com01Err.Inv Then
                 GetTanto = 15
                 dtsData.Dispose()
                 dtsData = Nothing
@@ -198,7 +198,7 @@ Public Class CLS_M29_Tanto
     ''' <summary>該当マスタの内容をデータセットに取得する</summary>
     Public Function GetTanto(ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
 
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String
 
         GetTanto = -255
@@ -219,7 +219,7 @@ Public Class CLS_M29_Tanto
                 Exit Try
             End If
             ''検索結果０件
-            If Com01Err = DatabaseDefinitions.Com01Err.Inv Then
+            If Com01Err = Com01Def.Com01Err.Inv Then
                 GetTanto = 15
                 Exit Try
             End If
@@ -273,10 +273,10 @@ Public Class CLS_M29_Tanto
                 FncMakeSqlRead += " TN.TAN_CD <> '" & Replace(.Cd_Not, "'", "''") & "' AND "
             End If
             If .Nm_Like <> "" Then
-                FncMakeSqlRead += " TN.TAN_NM LIKE '%" & SqlEscaper.Com06_ForSql(.Nm_Like, False) & "%' AND "
+                FncMakeSqlRead += " TN.TAN_NM LIKE '%" & Com06.Com06_ForSql(.Nm_Like, False) & "%' AND "
             End If
             If .Rm_Like <> "" Then
-                FncMakeSqlRead += " TN.TAN_RM LIKE '%" & SqlEscaper.Com06_ForSql(.Rm_Like, False) & "%' AND "
+                FncMakeSqlRead += " TN.TAN_RM LIKE '%" & Com06.Com06_ForSql(.Rm_Like, False) & "%' AND "
             End If
             If .BukaCd <> "" Then
                 FncMakeSqlRead += " TN.BUKA_CD = '" & Replace(.BukaCd, "'", "''") & "' AND "
@@ -334,7 +334,7 @@ Public Class CLS_M29_Tanto
                               , ByRef PO_ErrMsg As String _
                               , Optional ByRef PI_SiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn) As Integer
 
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String
         Dim dtsData As DataSet = Nothing
 
@@ -360,7 +360,7 @@ Public Class CLS_M29_Tanto
             End If
 
             ''検索結果０件
-            If Com01Err = DatabaseDefinitions.Com01Err.Inv Then
+            If Com01Err = Com01Def.Com01Err.Inv Then
                 GetOneTanto = 15
                 dtsData.Dispose()
                 dtsData = Nothing
@@ -398,7 +398,7 @@ Public Class CLS_M29_Tanto
                             , ByRef PI_CanCommit As Boolean _
                             , ByRef PO_ErrMsg As String) As Integer
 
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String
 
         FncInsert = -255
@@ -408,7 +408,7 @@ Public Class CLS_M29_Tanto
             'B-1.コミットの設定がTrueであればトランザクション開始
             If PI_CanCommit = True Then
                 Com01Err = Database.BeginTrans()
-                If Com01Err <> DatabaseDefinitions.Com01Err.Ok Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -438,15 +438,15 @@ Public Class CLS_M29_Tanto
 
             strSQL += "'" & gstrKaiCd & "', " 'KAISYA_CD
             strSQL += "'" & Replace(PI_AddStruct.Code, "'", "''") & "', "
-            strSQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Name, False) & "', "
-            strSQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Remark, False) & "', "
-            strSQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.ALPHA_NM, False) & "', "
-            strSQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.GAZO_FILE_NM, False) & "', "
+            strSQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.Name, False) & "', "
+            strSQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.Remark, False) & "', "
+            strSQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.ALPHA_NM, False) & "', "
+            strSQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.GAZO_FILE_NM, False) & "', "
             strSQL += "'" & Replace(PI_AddStruct.BUKA_CD, "'", "''") & "', "
-            strSQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.PASS, False) & "', "
-            strSQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.MAIL, False) & "', "
-            strSQL += "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.MAIL_ACCOUNT, False) & "', "
-            strSQL += "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.MAIL_PASS, False) & "', "
+            strSQL += "'" & Com06.Com06_ForSql(PI_AddStruct.PASS, False) & "', "
+            strSQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.MAIL, False) & "', "
+            strSQL += "N'" & Com06.Com06_ForSql(PI_AddStruct.MAIL_ACCOUNT, False) & "', "
+            strSQL += "'" & Com06.Com06_ForSql(PI_AddStruct.MAIL_PASS, False) & "', "
             strSQL += "" & CStr(PI_AddStruct.UseFlag) & ", "
             If PI_AddStruct.RegisteredDate <> "" Then
                 strSQL += "'" & Replace(PI_AddStruct.RegisteredDate, "'", "''") & "', "
@@ -467,17 +467,17 @@ Public Class CLS_M29_Tanto
 
             'B-4 エラー処理
             Select Case Com01Err
-                Case DatabaseDefinitions.Com01Err.PrKeyErr '主キー重複
+                Case Com01Def.Com01Err.PrKeyErr '主キー重複
                     PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_AddStruct.Code & "])"
                     FncInsert = -100
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.LockErr  'ロックされている様子？？
+                Case Com01Def.Com01Err.LockErr  'ロックされている様子？？
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_AddStruct.Code & "])"
                     FncInsert = -115
                     Exit Try
-                Case Is <> DatabaseDefinitions.Com01Err.Ok  '例外以外----
+                Case Is <> Com01Def.Com01Err.Ok  '例外以外----
                     PO_ErrMsg = "担当者マスタの追加に失敗しました。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_AddStruct.Code & "])"
                     Exit Try
@@ -502,7 +502,7 @@ Public Class CLS_M29_Tanto
     Public Function FncUpdate(ByRef PI_UpdStruct As gtypTanto _
                             , ByRef PI_CanCommit As Boolean _
                             , ByRef PO_ErrMsg As String) As Integer
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim bolTrnStartFalg As Boolean = False
         Dim strSQL As String
         Dim LockSts As Integer
@@ -516,7 +516,7 @@ Public Class CLS_M29_Tanto
             'B-1.コミットの設定がTrueであればトランザクション開始
             If PI_CanCommit = True Then
                 Com01Err = Database.BeginTrans()
-                If Com01Err <> DatabaseDefinitions.Com01Err.Ok Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -534,15 +534,15 @@ Public Class CLS_M29_Tanto
 
             strSQL = "UPDATE M29_TANTO SET "
 
-            strSQL += " TAN_NM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Name, False) & "', "
-            strSQL += " TAN_RM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Remark, False) & "', "
-            strSQL += " ALPHA_NM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.ALPHA_NM, False) & "', "
-            strSQL += " GAZO_FILE_NM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.GAZO_FILE_NM, False) & "', "
+            strSQL += " TAN_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Name, False) & "', "
+            strSQL += " TAN_RM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Remark, False) & "', "
+            strSQL += " ALPHA_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.ALPHA_NM, False) & "', "
+            strSQL += " GAZO_FILE_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.GAZO_FILE_NM, False) & "', "
             strSQL += " BUKA_CD = '" & Replace(PI_UpdStruct.BUKA_CD, "'", "''") & "', "
-            strSQL += " PASS = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.PASS, False) & "', "
-            strSQL += " MAIL = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.MAIL, False) & "', "
-            strSQL += " MAIL_ACCOUNT = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.MAIL_ACCOUNT, False) & "', "
-            strSQL += " MAIL_PASS = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.MAIL_PASS, False) & "', "
+            strSQL += " PASS = '" & Com06.Com06_ForSql(PI_UpdStruct.PASS, False) & "', "
+            strSQL += " MAIL = N'" & Com06.Com06_ForSql(PI_UpdStruct.MAIL, False) & "', "
+            strSQL += " MAIL_ACCOUNT = N'" & Com06.Com06_ForSql(PI_UpdStruct.MAIL_ACCOUNT, False) & "', "
+            strSQL += " MAIL_PASS = '" & Com06.Com06_ForSql(PI_UpdStruct.MAIL_PASS, False) & "', "
             strSQL += " SIYO_KBN = " & CStr(PI_UpdStruct.UseFlag) & ", "
             '登録年月日はセットしない
             If PI_UpdStruct.UpdatedDate <> "" Then
@@ -563,16 +563,16 @@ Public Class CLS_M29_Tanto
 
             'B-4 エラー処理
             Select Case Com01Err
-                Case DatabaseDefinitions.Com01Err.LockErr  'ロックされている様子？？
+                Case Com01Def.Com01Err.LockErr  'ロックされている様子？？
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_UpdStruct.Code & "])"
                     FncUpdate = -115
                     Exit Try
-                Case Is <> DatabaseDefinitions.Com01Err.Ok
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "担当者マスタの更新に失敗しました。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_UpdStruct.Code & "])"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     If updCnt <> 1 Then
                         PO_ErrMsg = "更新データがありませんでした。"
                         PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_UpdStruct.Code & "])"
@@ -611,7 +611,7 @@ Public Class CLS_M29_Tanto
     Public Function FncDelete(PI_Cd As String _
                             , ByRef PI_CanCommit As Boolean _
                             , ByRef PO_ErrMsg As String) As Integer
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim bolTrnStartFlag As Boolean = False
         Dim strSQL As String
         Dim LockSts As Integer
@@ -635,7 +635,7 @@ Public Class CLS_M29_Tanto
             'B-1.コミットの設定がTrueであればトランザクション開始
             If PI_CanCommit = True Then
                 Com01Err = Database.BeginTrans()
-                If Com01Err <> DatabaseDefinitions.Com01Err.Ok Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -659,12 +659,12 @@ Public Class CLS_M29_Tanto
 
             'B-4. エラー処理
             Select Case Com01Err
-                Case DatabaseDefinitions.Com01Err.LockErr  'ロックされている様子？？
+                Case Com01Def.Com01Err.LockErr  'ロックされている様子？？
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_Cd & "])"
                     FncDelete = -115
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Ok '成功
+                Case Com01Def.Com01Err.Ok '成功
                 Case Else 'エラー
                     PO_ErrMsg = "担当者マスタの更新に失敗しました。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_Cd & "])"
@@ -712,7 +712,7 @@ Public Class CLS_M29_Tanto
                                , ByRef PO_ErrMsg As String _
                                , Optional PI_OldCnter As Integer = -1) As Integer
 
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String
         Dim dtsData As DataSet = Nothing
 
@@ -729,11 +729,11 @@ Public Class CLS_M29_Tanto
             dtsData = New DataSet()
             Com01Err = Database.ExecuteAdapter(strSQL, dtsData, "")
             Select Case Com01Err
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_Cd & "])"
                     Exit Try
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     If PI_OldCnter = -1 Then
                         Exit Select
                     End If
@@ -743,7 +743,7 @@ Public Class CLS_M29_Tanto
                         FncLockMyRec = -100
                         Exit Try
                     End If
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"
                     PO_ErrMsg += "(担当者マスタ　担当者コード[" & PI_Cd & "])"
                     FncLockMyRec = -150
@@ -784,7 +784,7 @@ Public Class CLS_M29_Tanto
     ''' <returns>0:データなし 15:データあり(更新不可) 0以外:エラー</returns>
     Public Function FncDeleteCheck(PI_DelCd As String _
                                  , ByRef PO_ErrMsg As String) As Integer
-        Dim Com01Err As DatabaseDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String
         Dim dtsData As DataSet = Nothing
         Dim typDeleteCheck As typDelCheck
@@ -841,11 +841,11 @@ Public Class CLS_M29_Tanto
                 dtsData = New DataSet()
                 Com01Err = Database.ExecuteAdapter(strSQL, dtsData, "")
                 Select Case Com01Err
-                    Case DatabaseDefinitions.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         PO_ErrMsg = "この担当者は使用されているため削除できません(" & lisDeleteCheck(ii).TableDisplayName & "　担当者コード[" & PI_DelCd & "])"
                         FncDeleteCheck = 15
                         Exit Try
-                    Case DatabaseDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = lisDeleteCheck(ii).TableDisplayName & "での使用チェックに失敗しました(担当者コード[" & PI_DelCd & "])"
                         Exit Try

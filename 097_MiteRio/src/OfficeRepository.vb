@@ -1,9 +1,9 @@
 Public Class OfficeRepository
     Private Const C_CLASS_NAME = "CLS_M20_001"
-    Public Db As DatabaseAccess = Nothing
+    Public Db As Com01 = Nothing
 
     'コンストラクタ
-    Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Sub New(ByRef PI_Com01 As Com01)
         ' A Nothing connection is rejected at once rather than failing on the first query.
         If ((PI_Com01 Is Nothing)) Then
             Throw New Exception("CLS_M20_001初期化エラー  PI_Com01がNothingです")
@@ -24,7 +24,7 @@ Public Class OfficeRepository
     Public Function GetJigyou(ByRef PO_DataList As List(Of OfficeRecord), ByRef PO_ErrMsg As String) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim dsData As DataSet = Nothing
         Dim wrkData As New OfficeRecord
@@ -56,7 +56,7 @@ Public Class OfficeRepository
 
             ' No rows is not an error: the method returns 15 with PO_DataList empty and
             ' PO_ErrMsg "".
-            If (ComRtn = DatabaseDefinitions.Com01Err.Inv) Then
+            If (ComRtn = Com01Def.Com01Err.Inv) Then
                 intFncRtn = 15
                 dsData.Dispose()
                 dsData = Nothing
@@ -136,7 +136,7 @@ Public Class OfficeRepository
     Public Function GetJigyou(ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim strSQL As String
 
         intFncRtn = -255
@@ -161,7 +161,7 @@ Public Class OfficeRepository
                 Exit Try
             End If
 
-            If (ComRtn = DatabaseDefinitions.Com01Err.Inv) Then
+            If (ComRtn = Com01Def.Com01Err.Inv) Then
                 intFncRtn = 15
                 Exit Try
             End If
@@ -210,10 +210,10 @@ Public Class OfficeRepository
         ' IsNull gives '' for those names, so KOZA_NM_1 to 4 never reach SetToStruct as
         ' DBNull. The company test sits in ON rather than WHERE, so an account of another
         ' company with the same code is not joined.
-        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ1 ON KZ1.KOZA_CD = JG.KOZA_CD_1 AND KZ1.KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
-        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ2 ON KZ2.KOZA_CD = JG.KOZA_CD_2 AND KZ2.KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
-        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ3 ON KZ3.KOZA_CD = JG.KOZA_CD_3 AND KZ3.KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
-        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ4 ON KZ4.KOZA_CD = JG.KOZA_CD_4 AND KZ4.KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ1 ON KZ1.KOZA_CD = JG.KOZA_CD_1 AND KZ1.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
+        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ2 ON KZ2.KOZA_CD = JG.KOZA_CD_2 AND KZ2.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
+        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ3 ON KZ3.KOZA_CD = JG.KOZA_CD_3 AND KZ3.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
+        strSQL = strSQL & "LEFT JOIN M24_KOZA AS KZ4 ON KZ4.KOZA_CD = JG.KOZA_CD_4 AND KZ4.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
         ' Each optional condition ends in " AND " so that the company condition, always
         ' appended last, closes the WHERE clause. A new filter must keep that trailing AND.
@@ -225,42 +225,42 @@ Public Class OfficeRepository
             ' An empty string means no filter, here and in each text condition below. Range
             ' bounds are inclusive.
             If (.CodeFrom <> "") Then
-                strSQL = strSQL & " JG.JIGYOU_CD >= '" & SqlEscaper.Com06_ForSql(.CodeFrom, False) & "' AND "
+                strSQL = strSQL & " JG.JIGYOU_CD >= '" & Com06.Com06_ForSql(.CodeFrom, False) & "' AND "
             End If
             If (.CodeTo <> "") Then
-                strSQL = strSQL & " JG.JIGYOU_CD <= '" & SqlEscaper.Com06_ForSql(.CodeTo, False) & "' AND "
+                strSQL = strSQL & " JG.JIGYOU_CD <= '" & Com06.Com06_ForSql(.CodeTo, False) & "' AND "
             End If
 
             If (.Cd_Not <> "") Then
-                strSQL = strSQL & " JG.JIGYOU_CD <> '" & SqlEscaper.Com06_ForSql(.Cd_Not, False) & "' AND "
+                strSQL = strSQL & " JG.JIGYOU_CD <> '" & Com06.Com06_ForSql(.Cd_Not, False) & "' AND "
             End If
 
             ' The search text is wrapped in % on both sides, so it matches anywhere in the
             ' name.
             If (.Nm_Like <> "") Then
-                strSQL = strSQL & " JG.JIGYOU_NM Like '%" & SqlEscaper.Com06_ForSql(.Nm_Like, False) & "%' AND "
+                strSQL = strSQL & " JG.JIGYOU_NM Like '%" & Com06.Com06_ForSql(.Nm_Like, False) & "%' AND "
             End If
 
             If (.Rm_Like <> "") Then
-                strSQL = strSQL & " JG.JIGYOU_RM Like '%" & SqlEscaper.Com06_ForSql(.Rm_Like, False) & "%' AND "
+                strSQL = strSQL & " JG.JIGYOU_RM Like '%" & Com06.Com06_ForSql(.Rm_Like, False) & "%' AND "
             End If
 
             If Not (.TrkDate1 = "") Then
-                strSQL = strSQL & " JG.TRK_YMD >= '" & SqlEscaper.Com06_ForSql(.TrkDate1, False) & "' AND "
+                strSQL = strSQL & " JG.TRK_YMD >= '" & Com06.Com06_ForSql(.TrkDate1, False) & "' AND "
             End If
             If Not (.TrkDate2 = "") Then
-                strSQL = strSQL & " JG.TRK_YMD <= '" & SqlEscaper.Com06_ForSql(.TrkDate2, False) & "' AND "
+                strSQL = strSQL & " JG.TRK_YMD <= '" & Com06.Com06_ForSql(.TrkDate2, False) & "' AND "
             End If
 
             If Not (.MntDate1 = "") Then
-                strSQL = strSQL & " JG.MNT_YMD >= '" & SqlEscaper.Com06_ForSql(.MntDate1, False) & "' AND "
+                strSQL = strSQL & " JG.MNT_YMD >= '" & Com06.Com06_ForSql(.MntDate1, False) & "' AND "
             End If
             If Not (.MntDate2 = "") Then
-                strSQL = strSQL & " JG.MNT_YMD <= '" & SqlEscaper.Com06_ForSql(.MntDate2, False) & "' AND "
+                strSQL = strSQL & " JG.MNT_YMD <= '" & Com06.Com06_ForSql(.MntDate2, False) & "' AND "
             End If
 
             If (.Inpman <> "") Then
-                strSQL = strSQL & " JG.INPMAN = '" & SqlEscaper.Com06_ForSql(.Inpman, False) & "' AND "
+                strSQL = strSQL & " JG.INPMAN = '" & Com06.Com06_ForSql(.Inpman, False) & "' AND "
             End If
 
             ' -1 means no counter filter; any other value, including 0, filters on CNTER.
@@ -268,7 +268,7 @@ Public Class OfficeRepository
                 strSQL = strSQL & " JG.CNTER = " & .Cnter & " AND "
             End If
 
-            strSQL = strSQL & " JG.KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            strSQL = strSQL & " JG.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             ' Junjo 0 sorts ascending by code; any other value sorts descending.
             If (.Junjo = 0) Then
                 strSQL = strSQL & "ORDER BY JG.JIGYOU_CD ASC "
@@ -288,7 +288,7 @@ Public Class OfficeRepository
     Public Function GetOneJigyou(ByVal PI_Cd As String, ByRef PO_Data As OfficeRecord, ByRef PO_ErrMsg As String) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim dsData As DataSet = Nothing
 
@@ -316,7 +316,7 @@ Public Class OfficeRepository
                 Exit Try
             End If
 
-            If (ComRtn = DatabaseDefinitions.Com01Err.Inv) Then
+            If (ComRtn = Com01Def.Com01Err.Inv) Then
                 intFncRtn = 15
                 dsData.Dispose()
                 dsData = Nothing
@@ -357,7 +357,7 @@ Public Class OfficeRepository
     Public Function FncInsert(ByRef PI_AddStruct As OfficeRecord, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim blnBegantra As Boolean = False
         Dim strSQL As String
 
@@ -372,7 +372,7 @@ Public Class OfficeRepository
             ' transaction the caller holds, and this method neither commits nor rolls back.
             If (PI_CanCommit) Then
                 ComRtn = Db.BeginTrans()
-                If ComRtn <> DatabaseDefinitions.Com01Err.Ok Then
+                If ComRtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -398,30 +398,30 @@ Public Class OfficeRepository
             strSQL = strSQL & " INPMAN, "
             strSQL = strSQL & " CNTER "
             strSQL = strSQL & ") VALUES ("
-            strSQL = strSQL & "'" & AppContext.gstrKaiCd & "', "
-            strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Code, False) & "', "                  '事業所コード
-            strSQL = strSQL & "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Name, False) & "', "                 '事業所名
-            strSQL = strSQL & "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.Remark, False) & "', "               '事業所略名
-            strSQL = strSQL & "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.PRINT_MOJI1, False) & "', "          '表示文字1
-            strSQL = strSQL & "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.PRINT_MOJI2, False) & "', "          '表示文字2
-            strSQL = strSQL & "N'" & SqlEscaper.Com06_ForSql(PI_AddStruct.PRINT_MOJI3, False) & "', "          '表示文字3
-            strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.AccountCode1, False) & "', "          '口座コード
-            strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.AccountCode2, False) & "', "          '口座コード
-            strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.AccountCode3, False) & "', "          '口座コード
-            strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.AccountCode4, False) & "', "          '口座コード
+            strSQL = strSQL & "'" & FK01.gstrKaiCd & "', "
+            strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.Code, False) & "', "                  '事業所コード
+            strSQL = strSQL & "N'" & Com06.Com06_ForSql(PI_AddStruct.Name, False) & "', "                 '事業所名
+            strSQL = strSQL & "N'" & Com06.Com06_ForSql(PI_AddStruct.Remark, False) & "', "               '事業所略名
+            strSQL = strSQL & "N'" & Com06.Com06_ForSql(PI_AddStruct.PRINT_MOJI1, False) & "', "          '表示文字1
+            strSQL = strSQL & "N'" & Com06.Com06_ForSql(PI_AddStruct.PRINT_MOJI2, False) & "', "          '表示文字2
+            strSQL = strSQL & "N'" & Com06.Com06_ForSql(PI_AddStruct.PRINT_MOJI3, False) & "', "          '表示文字3
+            strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.AccountCode1, False) & "', "          '口座コード
+            strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.AccountCode2, False) & "', "          '口座コード
+            strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.AccountCode3, False) & "', "          '口座コード
+            strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.AccountCode4, False) & "', "          '口座コード
             ' An empty date is filled with the server time from GetSvrTime. A non-empty one,
             ' such as the string SetToStruct produced, is written as given.
             If (PI_AddStruct.RegisteredDate <> "") Then
-                strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "    '登録年月日
+                strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "    '登録年月日
             Else
-                strSQL = strSQL & " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"         '登録年月日
+                strSQL = strSQL & " '" & FK01.gcnnMain.GetSvrTime(False) & "',"         '登録年月日
             End If
             If (PI_AddStruct.UpdatedDate <> "") Then
-                strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.UpdatedDate, False) & "', "       '更新年月日
+                strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.UpdatedDate, False) & "', "       '更新年月日
             Else
-                strSQL = strSQL & " '" & AppContext.gcnnMain.GetSvrTime(False) & "',"                     '更新年月日
+                strSQL = strSQL & " '" & FK01.gcnnMain.GetSvrTime(False) & "',"                     '更新年月日
             End If
-            strSQL = strSQL & "'" & SqlEscaper.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "                '入力担当者
+            strSQL = strSQL & "'" & Com06.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "                '入力担当者
             ' A new office always starts at counter 0, the value FncLockMyRec later compares
             ' against.
             strSQL = strSQL & "0 "                                                          'カウンタ
@@ -430,19 +430,19 @@ Public Class OfficeRepository
             ComRtn = Db.RunSql(strSQL, 0)
             ' Return codes: -100 duplicate office code, -115 lock conflict, -255 any other
             ' failure. Each message names the office code.
-            If (ComRtn = DatabaseDefinitions.Com01Err.PrKeyErr) Then
+            If (ComRtn = Com01Def.Com01Err.PrKeyErr) Then
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"       ''2007/09/06
                 PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_AddStruct.Code & "])"
                 intFncRtn = -100
                 Exit Try
             End If
-            If (ComRtn = DatabaseDefinitions.Com01Err.LockErr) Then
+            If (ComRtn = Com01Def.Com01Err.LockErr) Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_AddStruct.Code & "])"
                 intFncRtn = -115
                 Exit Try
             End If
-            If (ComRtn <> DatabaseDefinitions.Com01Err.Ok) Then
+            If (ComRtn <> Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "事業所マスタの追加に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_AddStruct.Code & "])"
                 Exit Try
@@ -480,7 +480,7 @@ Public Class OfficeRepository
     Public Function FncUpdate(ByRef PI_UpdStruct As OfficeRecord, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim blnBegantra As Boolean = False
         Dim intRecCnt As Integer
         Dim strSQL As String
@@ -493,7 +493,7 @@ Public Class OfficeRepository
 
             If (PI_CanCommit) Then
                 ComRtn = Db.BeginTrans()
-                If ComRtn <> DatabaseDefinitions.Com01Err.Ok Then
+                If ComRtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -515,39 +515,39 @@ Public Class OfficeRepository
 
             strSQL = ""
             strSQL = "UPDATE M20_JIGYOUSYO SET "
-            strSQL = strSQL & " JIGYOU_NM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Name, False) & "', "                  '事業所名
-            strSQL = strSQL & " JIGYOU_RM = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Remark, False) & "', "                '事業所略名
-            strSQL = strSQL & " PRINT_MOJI1 = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.PRINT_MOJI1, False) & "', "         '表示文字1
-            strSQL = strSQL & " PRINT_MOJI2 = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.PRINT_MOJI2, False) & "', "         '表示文字2
-            strSQL = strSQL & " PRINT_MOJI3 = N'" & SqlEscaper.Com06_ForSql(PI_UpdStruct.PRINT_MOJI3, False) & "', "         '表示文字3
-            strSQL = strSQL & " KOZA_CD_1 = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.AccountCode1, False) & "', "           '口座コード
-            strSQL = strSQL & " KOZA_CD_2 = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.AccountCode2, False) & "', "           '口座コード
-            strSQL = strSQL & " KOZA_CD_3 = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.AccountCode3, False) & "', "           '口座コード
-            strSQL = strSQL & " KOZA_CD_4 = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.AccountCode4, False) & "', "           '口座コード
+            strSQL = strSQL & " JIGYOU_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Name, False) & "', "                  '事業所名
+            strSQL = strSQL & " JIGYOU_RM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Remark, False) & "', "                '事業所略名
+            strSQL = strSQL & " PRINT_MOJI1 = N'" & Com06.Com06_ForSql(PI_UpdStruct.PRINT_MOJI1, False) & "', "         '表示文字1
+            strSQL = strSQL & " PRINT_MOJI2 = N'" & Com06.Com06_ForSql(PI_UpdStruct.PRINT_MOJI2, False) & "', "         '表示文字2
+            strSQL = strSQL & " PRINT_MOJI3 = N'" & Com06.Com06_ForSql(PI_UpdStruct.PRINT_MOJI3, False) & "', "         '表示文字3
+            strSQL = strSQL & " KOZA_CD_1 = '" & Com06.Com06_ForSql(PI_UpdStruct.AccountCode1, False) & "', "           '口座コード
+            strSQL = strSQL & " KOZA_CD_2 = '" & Com06.Com06_ForSql(PI_UpdStruct.AccountCode2, False) & "', "           '口座コード
+            strSQL = strSQL & " KOZA_CD_3 = '" & Com06.Com06_ForSql(PI_UpdStruct.AccountCode3, False) & "', "           '口座コード
+            strSQL = strSQL & " KOZA_CD_4 = '" & Com06.Com06_ForSql(PI_UpdStruct.AccountCode4, False) & "', "           '口座コード
             ' An UpdatedDate carried over from SetToStruct is written back unchanged; an empty
             ' one takes the server time.
             If (PI_UpdStruct.UpdatedDate <> "") Then
-                strSQL = strSQL & " MNT_YMD = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.UpdatedDate, False) & "', "          '更新年月日
+                strSQL = strSQL & " MNT_YMD = '" & Com06.Com06_ForSql(PI_UpdStruct.UpdatedDate, False) & "', "          '更新年月日
             Else
-                strSQL = strSQL & " MNT_YMD = '" & AppContext.gcnnMain.GetSvrTime(False) & "',"      '更新年月日
+                strSQL = strSQL & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"      '更新年月日
             End If
-            strSQL = strSQL & " INPMAN = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "                    '更新担当者
+            strSQL = strSQL & " INPMAN = '" & Com06.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "                    '更新担当者
             ' Bumping the counter makes every other holder of the old CNTER fail the check in
             ' FncLockMyRec with -100. Example: two screens both read CNTER 3. The first save
             ' writes 4, so the second finds 4 <> 3 and stops without writing.
             strSQL = strSQL & " CNTER = (CNTER + 1) "
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " JIGYOU_CD = '" & SqlEscaper.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
-            strSQL = strSQL & " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            strSQL = strSQL & " JIGYOU_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ComRtn = Db.RunSql(strSQL, intRecCnt)
-            If (ComRtn = DatabaseDefinitions.Com01Err.LockErr) Then
+            If (ComRtn = Com01Def.Com01Err.LockErr) Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_UpdStruct.Code & "])"
                 intFncRtn = -115
                 Exit Try
             End If
-            If (ComRtn <> DatabaseDefinitions.Com01Err.Ok) Then
+            If (ComRtn <> Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "事業所マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_UpdStruct.Code & "])"
                 Exit Try
@@ -591,7 +591,7 @@ Public Class OfficeRepository
     Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim blnBegantra As Boolean = False
         Dim intFncRtn2 As Integer
         Dim strSQL As String
@@ -615,7 +615,7 @@ Public Class OfficeRepository
 
             If (PI_CanCommit) Then
                 ComRtn = Db.BeginTrans()
-                If ComRtn <> DatabaseDefinitions.Com01Err.Ok Then
+                If ComRtn <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -633,17 +633,17 @@ Public Class OfficeRepository
             strSQL = ""
             strSQL = "DELETE FROM M20_JIGYOUSYO "
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " JIGYOU_CD = '" & SqlEscaper.Com06_ForSql(PI_Cd, False) & "' AND "
-            strSQL = strSQL & " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            strSQL = strSQL & " JIGYOU_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ComRtn = Db.RunSql(strSQL, 0)
-            If (ComRtn = DatabaseDefinitions.Com01Err.LockErr) Then
+            If (ComRtn = Com01Def.Com01Err.LockErr) Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_Cd & "])"
                 intFncRtn = -115
                 Exit Try
             End If
-            If (ComRtn <> DatabaseDefinitions.Com01Err.Ok) Then
+            If (ComRtn <> Com01Def.Com01Err.Ok) Then
                 PO_ErrMsg = "事業所マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_Cd & "])"
                 Exit Try
@@ -677,7 +677,7 @@ Public Class OfficeRepository
                                               , Optional ByVal PI_OldCnter As Integer = -1) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim dsData As DataSet = Nothing
 
@@ -692,8 +692,8 @@ Public Class OfficeRepository
             ' wait for each other.
             strSQL = "SELECT CNTER FROM M20_JIGYOUSYO WITH (UPDLOCK) "
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " JIGYOU_CD = '" & SqlEscaper.Com06_ForSql(PI_Cd, False) & "' AND "
-            strSQL = strSQL & " KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+            strSQL = strSQL & " JIGYOU_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
+            strSQL = strSQL & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             dsData = New DataSet
             ComRtn = Db.ExecuteAdapter(strSQL, dsData, "")
@@ -701,12 +701,12 @@ Public Class OfficeRepository
 
                 ' A lock conflict leaves the return at -255 here, unlike the -115 that the
                 ' write methods return for LockErr.
-                Case DatabaseDefinitions.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_Cd & "])"
                     Exit Try
 
-                Case DatabaseDefinitions.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     ' -1 disables the counter check. Rows(0) is read only in this Ok branch,
                     ' because Inv is the no-row result.
                     If (PI_OldCnter <> -1) Then
@@ -720,7 +720,7 @@ Public Class OfficeRepository
 
                 ' Inv means the office was deleted after the caller read it. -150 lets callers
                 ' tell this apart from a counter mismatch (-100).
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(事業所マスタ　事業所コード[" & PI_Cd & "])"
                     intFncRtn = -150
@@ -760,7 +760,7 @@ Public Class OfficeRepository
     Public Function FncDeleteCheck(ByVal PI_DelCd As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim intFncRtn As Integer
-        Dim ComRtn As DatabaseDefinitions.Com01Err
+        Dim ComRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim dsData As DataSet = Nothing
         Dim Deletelist As typDelCheck     '削除チェックリスト構造体
@@ -866,8 +866,8 @@ Public Class OfficeRepository
                 ' Table and column names are concatenated as identifiers, so entries must come
                 ' from the fixed list above. Each listed table needs both the named column and
                 ' KAISYA_CD.
-                strSQL = "SELECT " & Deletelists.Item(i).ColNm & " FROM " & Deletelists.Item(i).TableName & " WHERE " & Deletelists.Item(i).ColNm & " = '" & SqlEscaper.Com06_ForSql(PI_DelCd, False) & "' "
-                strSQL = strSQL & " AND KAISYA_CD = '" & AppContext.gstrKaiCd & "' "
+                strSQL = "SELECT " & Deletelists.Item(i).ColNm & " FROM " & Deletelists.Item(i).TableName & " WHERE " & Deletelists.Item(i).ColNm & " = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' "
+                strSQL = strSQL & " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                 dsData = New DataSet
                 ComRtn = Db.ExecuteAdapter(strSQL, dsData, "")
@@ -875,12 +875,12 @@ Public Class OfficeRepository
                 ' Ok means at least one row refers to the office, so the loop stops at the
                 ' first table that uses it and reports that table's label. Inv means none, and
                 ' the loop moves on to the next table. Any other result fails the check.
-                If (ComRtn = DatabaseDefinitions.Com01Err.Ok) Then
+                If (ComRtn = Com01Def.Com01Err.Ok) Then
                     'データ有り
                     PO_ErrMsg = "この事業所は使用されているため削除できません(" & Deletelists.Item(i).TableLabel & "　事業所コード[" & PI_DelCd & "])"
                     Exit Try
                 Else
-                    If (ComRtn <> DatabaseDefinitions.Com01Err.Inv) Then
+                    If (ComRtn <> Com01Def.Com01Err.Inv) Then
                         'エラー
                         PO_ErrMsg = Deletelists.Item(i).TableLabel & "での使用チェックに失敗しました(事業所コード[" & PI_DelCd & "])"
                         Exit Try

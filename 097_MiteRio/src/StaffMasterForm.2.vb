@@ -5,7 +5,7 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
 
     '事業所データ格納用リスト
@@ -64,19 +64,19 @@ Partial Public Class StaffMasterForm
             Select Case tmpRad.Text
                 Case "事業所"
                     radTaisyo1.BackColor = m_colorSelected
-                    radTaisyo2.BackColor = AppContext.gcolorButtonBack
-                    radTaisyo3.BackColor = AppContext.gcolorButtonBack
+                    radTaisyo2.BackColor = FK01.gcolorButtonBack
+                    radTaisyo3.BackColor = FK01.gcolorButtonBack
                     Call FncShowItiranJigyou()
 
                 Case "部課"
-                    radTaisyo1.BackColor = AppContext.gcolorButtonBack
+                    radTaisyo1.BackColor = FK01.gcolorButtonBack
                     radTaisyo2.BackColor = m_colorSelected
-                    radTaisyo3.BackColor = AppContext.gcolorButtonBack
+                    radTaisyo3.BackColor = FK01.gcolorButtonBack
                     Call FncShowItiranBuka()
 
                 Case Else
-                    radTaisyo1.BackColor = AppContext.gcolorButtonBack
-                    radTaisyo2.BackColor = AppContext.gcolorButtonBack
+                    radTaisyo1.BackColor = FK01.gcolorButtonBack
+                    radTaisyo2.BackColor = FK01.gcolorButtonBack
                     radTaisyo3.BackColor = m_colorSelected
                     Call FncShowItiranTanto()
 
@@ -113,7 +113,7 @@ Partial Public Class StaffMasterForm
         Dim ds As New DataSet
 
         'ログイン端末情報読込
-        If AppContext.FncRead_C01_TANMATU_NowLogin(ds, PO_ErrMsg) < 0 Then
+        If FK01.FncRead_C01_TANMATU_NowLogin(ds, PO_ErrMsg) < 0 Then
             Exit Function
         End If
 
@@ -491,7 +491,7 @@ Partial Public Class StaffMasterForm
 
                 Call SubChangeMode(MyMode.InitErr)
 
-                Call AppContext.FK01_FncToTopGamenEx(Me.Handle, strMsg)
+                Call FK01.FK01_FncToTopGamenEx(Me.Handle, strMsg)
                 Exit Sub
 
             End If
@@ -517,7 +517,7 @@ Partial Public Class StaffMasterForm
                         Call SetToSpreadTanto(strMsg)
                         ' The image-folder button shows only on the staff list, and only when
                         ' gunyGAIKOKU_RIYO equals Ari.
-                        btnOpenImgDir.Visible = AppContext.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari
+                        btnOpenImgDir.Visible = FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari
                 End Select
 
             End If

@@ -1,5 +1,5 @@
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
 #Region "オーナー設定・プロパティ"
 #End Region

@@ -2,7 +2,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
     Private Sub SetLineBackColor(ByVal PI_Row As Integer)
         Dim strMsg As String = ""
@@ -20,7 +20,7 @@ Partial Public Class StaffMasterForm
 
                     '行全体を背景色に（削除チェックボックスは白）
                     .Cells(PI_Row, m_delCol + 1, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = AppContext.gcolorChangeRow          'カレント行は灰色ー（共通処理）
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow          'カレント行は灰色ー（共通処理）
                 Else
                     Select Case m_curSht
                         Case SheetKind.Jigyou
@@ -37,8 +37,8 @@ Partial Public Class StaffMasterForm
                             ' the password (column 9) and mail password (column 12) only on the
                             ' row whose column 4 staff code equals its own; both sides are trimmed
                             ' before comparing.
-                            If AppContext.gstrInpMan.Trim <> "9999" Then                    'ログインが管理者ではない場合
-                                If AppContext.gstrInpMan.Trim <> .Cells(PI_Row, 4).Text.Trim Then     'コードが自分の担当者コードではない場合
+                            If FK01.gstrInpMan.Trim <> "9999" Then                    'ログインが管理者ではない場合
+                                If FK01.gstrInpMan.Trim <> .Cells(PI_Row, 4).Text.Trim Then     'コードが自分の担当者コードではない場合
                                     'パスワードとメールパスワードは変更できないように
                                     Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 9, PI_Row, 9, SpdComm.genmCellState.UnEditable_Skip)
                                     Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 12, PI_Row, 12, SpdComm.genmCellState.UnEditable_Skip)
@@ -411,7 +411,7 @@ Partial Public Class StaffMasterForm
             ' The selected entry is found by the text of the column just left of the edited one.
             ' Each list column must therefore sit directly right of the column it looks up from
             ' (office 2/3, usage category 13/14).
-            Call ComboHelper.FK04_GetComboSelectIndex(Me.cboItiranCombo, Me.spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            Call FK04.FK04_GetComboSelectIndex(Me.cboItiranCombo, Me.spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -449,7 +449,7 @@ Partial Public Class StaffMasterForm
                 Next i
             End If
 
-            Call ComboHelper.FK04_GetComboSelectIndex(Me.cboItiranCombo, Me.spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            Call FK04.FK04_GetComboSelectIndex(Me.cboItiranCombo, Me.spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
         Catch ex As Exception
             Dim st As New StackTrace()

@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread
 
 
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
     '変数
 

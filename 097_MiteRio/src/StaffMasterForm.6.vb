@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
     '///////////////////////////////////////////////////////////////////////////////////
     '// スプレッド列
@@ -568,7 +568,7 @@ Partial Public Class StaffMasterForm
                         oneRec.AccountCode3 = sheet.Cells(i, 12).Text
                         oneRec.AccountCode4 = sheet.Cells(i, 14).Text
                         oneRec.UpdatedDate = ""
-                        oneRec.INPMAN = AppContext.gstrInpMan
+                        oneRec.INPMAN = FK01.gstrInpMan
                         ' CNTER from column 19 is sent only with updates.
                         If oneRec.KousinSiji = MasterDefinitions.defKousin.Upd Then
                             oneRec.CNTER = CInt(sheet.Cells(i, 19).Value)
@@ -587,7 +587,7 @@ Partial Public Class StaffMasterForm
 
             ' Runs only after a successful write, so the office combo lists the offices just
             ' saved.
-            Call ComboHelper.FK04_SetCombo_Jigyou(False, strErrMsg, Me._officeCombo)
+            Call FK04.FK04_SetCombo_Jigyou(False, strErrMsg, Me._officeCombo)
 
             KousinJigyou = C_OK
         Catch ex As Exception
@@ -649,18 +649,18 @@ Partial Public Class StaffMasterForm
                 Select Case WriteData.KousinSiji
                     Case MasterDefinitions.defKousin.Del
                         ' The operation log line is written before the delete is attempted.
-                        AppContext.FK01_WriteOpeLog("登録", "削除, 事業所：" & WriteData.Code & " " & WriteData.Name)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 事業所：" & WriteData.Code & " " & WriteData.Name)
                         intFncRtn = MDL_M29_Main.m_clsJg.FncDelete(WriteData.Code, False, PO_ErrMsg)
                         If intFncRtn <> C_OK Then Exit Try
 
                     Case MasterDefinitions.defKousin.Add
-                        AppContext.FK01_WriteOpeLog("登録", "追加, 事業所：" & WriteData.Code & " " & WriteData.Name)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 事業所：" & WriteData.Code & " " & WriteData.Name)
 
                         intFncRtn = MDL_M29_Main.m_clsJg.FncInsert(WriteData, False, PO_ErrMsg)
                         If intFncRtn <> C_OK Then Exit Try
 
                     Case MasterDefinitions.defKousin.Upd
-                        AppContext.FK01_WriteOpeLog("登録", "更新, 事業所：" & WriteData.Code & " " & WriteData.Name)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 事業所：" & WriteData.Code & " " & WriteData.Name)
 
                         intFncRtn = MDL_M29_Main.m_clsJg.FncUpdate(WriteData, False, PO_ErrMsg)
 
@@ -753,7 +753,7 @@ Partial Public Class StaffMasterForm
                         oneRec.DAIJIN_BMN = sheet.Cells(i, 10).Text
                         oneRec.RegisteredDate = ""
                         oneRec.UpdatedDate = ""
-                        oneRec.INPMAN = AppContext.gstrInpMan
+                        oneRec.INPMAN = FK01.gstrInpMan
                         If oneRec.KousinSiji = MasterDefinitions.defKousin.Upd Then
                             oneRec.CNTER = CInt(sheet.Cells(i, 14).Value)
                         End If

@@ -1,5 +1,5 @@
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
     '対象のシート
     '更新日時のcol

@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win
 
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
 #Region "Windows フォーム デザイナーで生成されたコード "
 

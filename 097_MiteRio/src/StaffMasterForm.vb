@@ -9,7 +9,7 @@ Imports GrapeCity.Win.Editors
 ''' </summary>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class StaffMasterForm
-    Inherits BaseMasterForm
+    Inherits FRM_COM01_001
 
 #Region "定数など"
     ' スタイル名称(Cell Type)
@@ -112,10 +112,10 @@ Partial Public Class StaffMasterForm
             m_curEditor = Nothing
 
             '権限
-            m_kengenHyj = AppContext.FK01_Kengen_CanSyokai(-1)
-            m_kengenAdd = AppContext.FK01_Kengen_CanAdd(-1)
-            m_kengenEdt = AppContext.FK01_Kengen_CanEdit(-1)
-            m_kengenDel = AppContext.FK01_Kengen_CanDelete(-1)
+            m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
+            m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1)
+            m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1)
+            m_kengenDel = FK01.FK01_Kengen_CanDelete(-1)
 
             '会計ソフト
             m_canUseYayoi = False
@@ -124,11 +124,11 @@ Partial Public Class StaffMasterForm
             m_canUseDaijin = False
             ' At most one of these flags becomes True. They decide which of columns 7 to 10 on
             ' sheet index 1 are shown.
-            If AppContext.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then
+            If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then
                 m_canUseYayoi = True
-            ElseIf AppContext.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
+            ElseIf FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
                 m_canUseBugyo_i = True
-            ElseIf AppContext.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin Then
+            ElseIf FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin Then
                 m_canUseDaijin = True
             End If
 
@@ -142,9 +142,9 @@ Partial Public Class StaffMasterForm
                 Exit Try
             End If
 
-            m_clsJg = New OfficeRepository(AppContext.gcnnMain)
-            m_clsBk = New CLS_M28_Buka(AppContext.gcnnMain)
-            m_clsTn = New CLS_M29_Tanto(AppContext.gcnnMain)
+            m_clsJg = New OfficeRepository(FK01.gcnnMain)
+            m_clsBk = New CLS_M28_Buka(FK01.gcnnMain)
+            m_clsTn = New CLS_M29_Tanto(FK01.gcnnMain)
 
             m_jgData = New List(Of OfficeRepository.OfficeRecord)
             m_bkData = New List(Of CLS_M28_Buka.gtypBuka)
@@ -152,7 +152,7 @@ Partial Public Class StaffMasterForm
 
             MakeSentakuList()
 
-            ComboHelper.FK04_SetCombo_Jigyou(False, WK_ERR_STR, _officeCombo)
+            FK04.FK04_SetCombo_Jigyou(False, WK_ERR_STR, _officeCombo)
 
             _tabRadioButtons(0) = radTaisyo1
             _tabRadioButtons(1) = radTaisyo2
@@ -186,27 +186,27 @@ Partial Public Class StaffMasterForm
             '-----------------------------------------------------------------------
             ' アクティブPG更新
             '-----------------------------------------------------------------------
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, WK_ERR_STR) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, WK_ERR_STR) < 0 Then
                 Exit Try
             End If
 
             ' CStr of a FormWindowState gives its number, for example "2" for Maximized and "1"
             ' for Minimized. A maximized window restores only its state, and a minimized one is
             ' ignored so the form never opens minimized.
-            If FileAndIniUtils.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
                 If wkStr = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf wkStr <> CStr(FormWindowState.Minimized) Then
-                    If FileAndIniUtils.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
                         Me.Width = CInt(wkStr)
                     End If
-                    If FileAndIniUtils.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
                         Me.Height = CInt(wkStr)
                     End If
-                    If FileAndIniUtils.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
                         Me.Top = CInt(wkStr)
                     End If
-                    If FileAndIniUtils.Com05_IniGet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
                         Me.Left = CInt(wkStr)
                     End If
                 End If
@@ -248,15 +248,15 @@ Partial Public Class StaffMasterForm
         End If
 
         '終了ログを書く
-        AppContext.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         ' These values are written even when the window is maximized or minimized. On the next
         ' load only the state is used in those cases, and the saved size is ignored.
-        Call FileAndIniUtils.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        Call FileAndIniUtils.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call FileAndIniUtils.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call FileAndIniUtils.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call FileAndIniUtils.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
     End Sub
 
 #End Region
@@ -351,7 +351,7 @@ Partial Public Class StaffMasterForm
 
             ' When gunyGAIKOKU_RIYO is 0, columns 7 and 8 on the staff sheet stay hidden whatever
             ' the rights are.
-            If AppContext.gunyGAIKOKU_RIYO = 0 Then
+            If FK01.gunyGAIKOKU_RIYO = 0 Then
                 spdMaster.Sheets(2).Columns(7).Visible = False  ' 外国
                 spdMaster.Sheets(2).Columns(8).Visible = False  ' 適格事業
             End If

@@ -44,16 +44,16 @@ Friend Module MDL_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            AppCommon.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             'ＦＫ初期処理
-            If AppCommon.FK01_Initialize(True, MsgID) <> 0 Then
+            If FK01.FK01_Initialize(True, MsgID) <> 0 Then
                 ' Exit Sub still runs Finally, so any MsgID is shown and the mutex released.
                 Exit Sub
             End If
 
             'log
-            AppCommon.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             '履歴検索
             Dim mainForm As New SalesReferenceForm()
@@ -65,7 +65,7 @@ Friend Module MDL_Main
             End If
 
             'DB,Excel終了処理
-            AppCommon.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace

@@ -3,9 +3,9 @@ Option Strict On
 
 Imports HKY
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
-    Private m_SpdRowBakcColor_Upper As Drawing.Color = AppCommon.gcolorLightBlue
+    Private m_SpdRowBakcColor_Upper As Drawing.Color = FK01.gcolorLightBlue
     Private m_SpdRowBakcColor_Lower As Drawing.Color = Drawing.Color.White
     Private m_bAutoDenpyoBox As Boolean = False
     Private m_nDataNo As System.Int32 = 0                   'データNo
@@ -14,7 +14,7 @@ Partial Public Class SalesReferenceForm
     ''' <summary>
     ''' Both lists start empty rather than Nothing, so code can read them before any data is loaded.
     ''' </summary>
-    Private _currencyList As List(Of SalesModule.CurrencyInfo) = New List(Of SalesModule.CurrencyInfo)
+    Private _currencyList As List(Of MDL_FK25.CurrencyInfo) = New List(Of MDL_FK25.CurrencyInfo)
     Private m_Rireki As List(Of HistoryEntry) = New List(Of HistoryEntry) '売上参照画面 過去の出荷情報
 
     '過去の出荷情報のフォームピッタリ取得
@@ -53,7 +53,7 @@ Partial Public Class SalesReferenceForm
             If SetSpdInfo(strMsg) <> 0 Then Exit Try '@3:SPREAD初期設定
 
             '自己取引関連
-            m_clsToksk = New CLS_M32_Toksk(AppCommon.gcnnMain)  'M32_Tokskクラスのコンストラクタ（DBを開く関係で自分で作る必要あり。）
+            m_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)  'M32_Tokskクラスのコンストラクタ（DBを開く関係で自分で作る必要あり。）
 
         Catch ex As Exception
             ' Frame 0 is this constructor, so the message names the form type and ".ctor" after

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '参照対象データを特定する情報
 
@@ -22,7 +22,7 @@ Partial Public Class SalesReferenceForm
         Dim bStartSuccess As Boolean = False
 
         Try
-            nRtn = AppCommon.FK01_UpdateActivePG(AppCommon.gstrPgID, Me.Handle, strErrMsg)
+            nRtn = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg)
             If nRtn < 0 Then
                 Exit Try
             End If
@@ -33,7 +33,7 @@ Partial Public Class SalesReferenceForm
             Else
 
                 '通貨リストの設定
-                nRtn = SalesModule.FK25_SetTukaLst(_currencyList, False, strErrMsg)
+                nRtn = MDL_FK25.FK25_SetTukaLst(_currencyList, False, strErrMsg)
                 If nRtn <> cFRM_NORMAL Then
                     ' Only return code 15 gets its message replaced here; any other failure keeps
                     ' the message the currency routine returned.
@@ -62,7 +62,7 @@ Partial Public Class SalesReferenceForm
                 End If
 
                 'ウィンドウの状態はiniファイルに最後の状態のものを保持
-                nRtn = Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "WindowState", strDatTmp)
+                nRtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strDatTmp)
                 ' The values follow FormWindowState, where 1 is Minimized and 2 is Maximized. A
                 ' missing or non-numeric entry leaves the designer's position and size unchanged.
                 ' CInt rounds any decimal text that IsNumeric accepts, so "2.4" becomes 2.
@@ -79,22 +79,22 @@ Partial Public Class SalesReferenceForm
                         ' that value.
                         Case Else
                             '画面位置、サイズの復元
-                            nRtn = Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strDatTmp)
+                            nRtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strDatTmp)
                             If (nRtn = 0) AndAlso (IsNumeric(strDatTmp)) Then
                                 Me.Left = CInt(strDatTmp)
                             End If
 
-                            nRtn = Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenTop", strDatTmp)
+                            nRtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strDatTmp)
                             If (nRtn = 0) AndAlso (IsNumeric(strDatTmp)) Then
                                 Me.Top = CInt(strDatTmp)
                             End If
 
-                            nRtn = Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strDatTmp)
+                            nRtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strDatTmp)
                             If (nRtn = 0) AndAlso (IsNumeric(strDatTmp)) Then
                                 Me.Width = CInt(strDatTmp)
                             End If
 
-                            nRtn = Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strDatTmp)
+                            nRtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strDatTmp)
                             If (nRtn = 0) AndAlso (IsNumeric(strDatTmp)) Then
                                 Me.Height = CInt(strDatTmp)
                             End If
@@ -118,27 +118,27 @@ Partial Public Class SalesReferenceForm
                 lblJyuNo.Text = ""
                 ' Parameter 1 is the caller's window handle. It stays 0 when the parameter is
                 ' absent or not numeric, and 0 means no window is brought to the front on close.
-                If AppCommon.gstrAddParam.Length >= 2 Then
-                    If IsNumeric(AppCommon.gstrAddParam(1)) Then
-                        m_Yobidasimoto_Handle = CInt(AppCommon.gstrAddParam(1))
+                If FK01.gstrAddParam.Length >= 2 Then
+                    If IsNumeric(FK01.gstrAddParam(1)) Then
+                        m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
                     End If
                 End If
                 ' Parameter 2, the data number, is required. OrElse keeps index 2 from being read
                 ' when fewer than three parameters were passed.
-                If AppCommon.gstrAddParam.Length < 3 OrElse _
-                   Not IsNumeric(AppCommon.gstrAddParam(2)) Then
+                If FK01.gstrAddParam.Length < 3 OrElse _
+                   Not IsNumeric(FK01.gstrAddParam(2)) Then
                     strErrMsg = "システムエラーです。" & vbCrLf & _
                                 "起動引数（データNo）を指定せずにこの画面を呼出されました。"
                     Exit Try
                 Else
                     ' IsNumeric also accepts values too large for Integer. CInt then throws
                     ' OverflowException, which the Catch below turns into the error message.
-                    SubModeQuickDsp(CInt(AppCommon.gstrAddParam(2)))
+                    SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))
                 End If
 
                 ' The log records whatever slip number and customer code are on screen after the
                 ' quick display.
-                AppCommon.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & ", 得意先コード: " & lblTokskCd.Text)
+                FK01.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & ", 得意先コード: " & lblTokskCd.Text)
                 bStartSuccess = True
             End If
 
@@ -228,20 +228,20 @@ Partial Public Class SalesReferenceForm
         ' bringing the caller to the front.
         Try
             '終了ログ
-            AppCommon.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
 
             FK03Uri.EndSansyo()
 
             'ウィンドウの状態、表示位置、サイズをiniファイルに保持
-            Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
-            Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             ' The caller is brought forward only when a handle was passed at startup.
             If (m_Yobidasimoto_Handle <> 0) Then
-                AppCommon.FK01_FncToTopGamenEx(m_Yobidasimoto_Handle, "")
+                FK01.FK01_FncToTopGamenEx(m_Yobidasimoto_Handle, "")
             End If
 
         Catch ex As Exception
@@ -326,7 +326,7 @@ Partial Public Class SalesReferenceForm
                 e.Handled = True
                 Dim ret As Integer = FK03Uri.ShowSansyo(Me, lstDenpyo, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.Include)
                 ' Once the search dialog closes, this window is brought back to the front.
-                AppCommon.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
                 If ret = cFRM_NORMAL Then
                     ' Only the first entry of the result list is used.
                     txtDenNo.Text = lstDenpyo(0).DEN_NO
@@ -358,7 +358,7 @@ Partial Public Class SalesReferenceForm
 
                 If Trim(txtDenNo.Text) = "" Then
                     Dim ret As Integer = FK03Uri.ShowSansyo(Me, lstDenpyo, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.Include)
-                    AppCommon.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     If ret = cFRM_NORMAL Then
                         Dim mytoksk As FK03Uri.gtypFK03Uri = lstDenpyo(0)
                         txtDenNo.Text = mytoksk.DEN_NO
@@ -562,7 +562,7 @@ Partial Public Class SalesReferenceForm
     Private Sub spd1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SpreadGrid.EnabledChanged
         With lblLineNo
             If (SpreadGrid.Enabled) Then
-                .BackColor = AppCommon.gcolorLabelBack
+                .BackColor = FK01.gcolorLabelBack
             Else
                 ' When the grid is disabled, the line number label takes the header color so that
                 ' it blends with the grey grid.
@@ -755,7 +755,7 @@ Partial Public Class SalesReferenceForm
             End If
             '数量
             If (SpdComm.AddNamedStyle_Currency(SpreadGrid, C_STYLENAME_SUR, _
-                                          AppCommon.gKetaSUR_SYOSU_DISP, _
+                                          FK01.gKetaSUR_SYOSU_DISP, _
                                           -9999999.0R, _
                                            9999999.0R, _
                                           True, _
@@ -769,7 +769,7 @@ Partial Public Class SalesReferenceForm
             End If
             '重量
             If (SpdComm.AddNamedStyle_Currency(SpreadGrid, C_STYLENAME_JUR, _
-                                          AppCommon.gKetaJUR_SYOSU_DISP, _
+                                          FK01.gKetaJUR_SYOSU_DISP, _
                                           -9999999.0R, _
                                            9999999.0R, _
                                           True, _
@@ -783,7 +783,7 @@ Partial Public Class SalesReferenceForm
             End If
             '単価
             If (SpdComm.AddNamedStyle_Currency(SpreadGrid, C_STYLENAME_TANKA, _
-                                          AppCommon.gKetaTANKA_SYOSU_DISP, _
+                                          FK01.gKetaTANKA_SYOSU_DISP, _
                                           -999999999.0R, _
                                            999999999.0R, _
                                           True, _
@@ -797,7 +797,7 @@ Partial Public Class SalesReferenceForm
             End If
             '外貨単価
             If (SpdComm.AddNamedStyle_Currency(SpreadGrid, C_STYLENAME_GAI_TANKA, _
-                                          AppCommon.gKetaTANKA_SYOSU_DISP, _
+                                          FK01.gKetaTANKA_SYOSU_DISP, _
                                           -999999999.0R, _
                                            999999999.0R, _
                                           True, _

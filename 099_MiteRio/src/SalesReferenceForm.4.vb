@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "【宣言】"
 
@@ -25,7 +25,7 @@ Partial Public Class SalesReferenceForm
                           ByRef PO_ErrMsg As String _
                         ) As Integer
 
-        Dim intRc As Integer = AppCommon.RC_SUB_INTERNAL_ERR
+        Dim intRc As Integer = FK01.RC_SUB_INTERNAL_ERR
 
         Try
 
@@ -188,7 +188,7 @@ Partial Public Class SalesReferenceForm
                 End With
             Next
 
-            intRc = AppCommon.RC_SUB_NORMAL_END
+            intRc = FK01.RC_SUB_NORMAL_END
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this method, so the message names the method that
@@ -211,7 +211,7 @@ Partial Public Class SalesReferenceForm
                           ByRef PO_ErrMsg As String _
                         ) As Integer
 
-        Dim intRc As Integer = AppCommon.RC_SUB_INTERNAL_ERR
+        Dim intRc As Integer = FK01.RC_SUB_INTERNAL_ERR
 
         Dim aryShortcutTgtCtl As New List(Of String)
 
@@ -224,7 +224,7 @@ Partial Public Class SalesReferenceForm
             ' The target list passed here is always empty.
             Call CtlDef.SetShortcuts(Me, Me.GcShortcut1, aryShortcutTgtCtl.ToArray, False)
 
-            intRc = AppCommon.RC_SUB_NORMAL_END
+            intRc = FK01.RC_SUB_NORMAL_END
 
         Catch ex As Exception
             Dim stFm As StackFrame = New StackTrace().GetFrame(0)
@@ -245,7 +245,7 @@ Partial Public Class SalesReferenceForm
                           ByRef PO_ErrMsg As String _
                         ) As Integer
 
-        Dim intRc As Integer = AppCommon.RC_SUB_INTERNAL_ERR
+        Dim intRc As Integer = FK01.RC_SUB_INTERNAL_ERR
 
         Try
 
@@ -254,12 +254,12 @@ Partial Public Class SalesReferenceForm
             With m_SpdInfo.Fld(SheetFieldId.TOKSK_PSN_MEI)
                 ' The header caption for TOKSK_PSN_MEI comes from AppCommon.gstrKIKAKU_TITLE
                 ' rather than being fixed in this form.
-                Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = AppCommon.gstrKIKAKU_TITLE
+                Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
             ' TEKIYO_TEXT and RENRAKU_CMT_SND share column 4 in tiers 0 and 1; disabling both
             ' leaves no displayed field there, which lets SpdInitialize hide the whole column.
-            If AppCommon.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
                 With m_SpdInfo.Fld(SheetFieldId.TEKIYO_TEXT)
                     .IsYuko = False
                     .IsDisp = False
@@ -274,7 +274,7 @@ Partial Public Class SalesReferenceForm
 
             ' The same applies to the case-quantity fields SONOTA_CMT and NEBIKI_RITU, which share
             ' column 8.
-            If AppCommon.gunyUSE_IRISU_CASE <> FKDef.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_IRISU_CASE <> FKDef.genmKyokaKbn.Ari Then
                 With m_SpdInfo.Fld(SheetFieldId.SONOTA_CMT)
                     .IsYuko = False
                     .IsDisp = False
@@ -287,7 +287,7 @@ Partial Public Class SalesReferenceForm
                 End With
             End If
 
-            intRc = AppCommon.RC_SUB_NORMAL_END
+            intRc = FK01.RC_SUB_NORMAL_END
 
         Catch ex As Exception
             Dim stFm As StackFrame = New StackTrace().GetFrame(0)
@@ -308,7 +308,7 @@ Partial Public Class SalesReferenceForm
                           ByRef PO_ErrMsg As String _
                         ) As Integer
 
-        Dim intRc As Integer = AppCommon.RC_SUB_INTERNAL_ERR
+        Dim intRc As Integer = FK01.RC_SUB_INTERNAL_ERR
 
         Dim tmpCtrl As New Control
         Dim baseCtrl As New Control
@@ -367,7 +367,7 @@ Partial Public Class SalesReferenceForm
             ' Top 80 and Height 40 gives 157, and with no visible panel the height is 37.
             grpHd.Height = intDspBottomMax + 37
 
-            intRc = AppCommon.RC_SUB_NORMAL_END
+            intRc = FK01.RC_SUB_NORMAL_END
 
         Catch ex As Exception
             Dim stFm As StackFrame = New StackTrace().GetFrame(0)
@@ -389,7 +389,7 @@ Partial Public Class SalesReferenceForm
                           ByRef PO_ErrMsg As String _
                         ) As Integer
 
-        Dim intRc As Integer = AppCommon.RC_SUB_INTERNAL_ERR
+        Dim intRc As Integer = FK01.RC_SUB_INTERNAL_ERR
 
         Dim tmpCtrl As Control
         Dim intDspBottomMax As Integer
@@ -441,7 +441,7 @@ Partial Public Class SalesReferenceForm
             Next
             Me.grpHd.Height = intDspBottomMax + 37
 
-            intRc = AppCommon.RC_SUB_NORMAL_END
+            intRc = FK01.RC_SUB_NORMAL_END
 
         Catch ex As Exception
             Dim stFm As StackFrame = New StackTrace().GetFrame(0)
@@ -462,7 +462,7 @@ Partial Public Class SalesReferenceForm
                           ByRef PO_ErrMsg As String _
                         ) As Integer
 
-        Dim intRc As Integer = AppCommon.RC_SUB_INTERNAL_ERR
+        Dim intRc As Integer = FK01.RC_SUB_INTERNAL_ERR
 
         Try
             PO_ErrMsg = ""
@@ -542,7 +542,7 @@ Partial Public Class SalesReferenceForm
                 End If
             Next
 
-            intRc = AppCommon.RC_SUB_NORMAL_END
+            intRc = FK01.RC_SUB_NORMAL_END
 
         Catch ex As Exception
             Dim stFm As StackFrame = New StackTrace().GetFrame(0)
@@ -642,7 +642,7 @@ Partial Public Class SalesReferenceForm
                         .Visible = True
 
                         '海外判定に応じて使用するコントロールを可視設定を行う
-                        If HideControls_On_GaikokuFl(m_Toksk.GAIKOKU_FL, strMsg) <> AppCommon.RC_SUB_NORMAL_END Then
+                        If HideControls_On_GaikokuFl(m_Toksk.GAIKOKU_FL, strMsg) <> FK01.RC_SUB_NORMAL_END Then
                             ' Exit Sub still runs the Finally block, so the message from
                             ' HideControls_On_GaikokuFl is shown; the body group, the history
                             ' panel and m_Mode are left as they were.
@@ -715,7 +715,7 @@ Partial Public Class SalesReferenceForm
                         .Visible = True
 
                         '海外判定に応じて使用するコントロールを可視設定を行う
-                        If HideControls_On_GaikokuFl(m_Toksk.GAIKOKU_FL, strMsg) <> AppCommon.RC_SUB_NORMAL_END Then
+                        If HideControls_On_GaikokuFl(m_Toksk.GAIKOKU_FL, strMsg) <> FK01.RC_SUB_NORMAL_END Then
                             ' As in history mode, the Finally block shows the message and m_Mode
                             ' keeps its old value.
                             Exit Sub

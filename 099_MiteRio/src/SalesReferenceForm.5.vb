@@ -3,7 +3,7 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "画面制御"
@@ -218,7 +218,7 @@ Partial Public Class SalesReferenceForm
         Try
 
             'ログ
-            AppCommon.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & ",  得意先コード: " & lblTokskCd.Text)
+            FK01.FK01_WriteOpeLog("表示", "売上No: " & txtDenNo.Text & ",  得意先コード: " & lblTokskCd.Text)
 
             '操作禁止
             Me.Enabled = False

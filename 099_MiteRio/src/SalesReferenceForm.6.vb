@@ -1,7 +1,7 @@
 Imports System.Text
 
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Loads every logged header version of slip PI_DataNo for the current company, oldest MNT_YMD
@@ -37,16 +37,16 @@ Partial Public Class SalesReferenceForm
             strSQL.AppendLine(" DR11_URI_HD_LOG AS UHL ")
             strSQL.AppendLine(" LEFT JOIN M27_TIKU AS TI ON ")
             strSQL.AppendLine("   TI.TIKU_CD = UHL.TIKU_CD AND ")
-            strSQL.AppendLine("   TI.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   TI.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
             strSQL.AppendLine("   TN.TAN_CD = UHL.TAN_CD AND ")
-            strSQL.AppendLine("   TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
             strSQL.AppendLine("   JG.JIGYOU_CD = UHL.JIGYOU_CD AND ")
-            strSQL.AppendLine("   JG.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ")
             strSQL.AppendLine("   TN2.TAN_CD = UHL.INPMAN AND ")
-            strSQL.AppendLine("   TN2.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" UHL.DATA_NO = " & PI_DataNo & " AND ")
             If PI_DelOnly = True Then
@@ -54,14 +54,14 @@ Partial Public Class SalesReferenceForm
                 ' joins onto the KAISYA_CD condition below.
                 strSQL.AppendLine(" UHL.LOG_FL = " & 4 & " AND ")
             End If
-            strSQL.AppendLine(" UHL.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            strSQL.AppendLine(" UHL.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("ORDER BY ")
             ' Ascending MNT_YMD puts the oldest version first in m_Rireki.
             strSQL.AppendLine(" UHL.MNT_YMD ")
 
             '実行
             wkSet = New DataSet
-            Com01Err = AppCommon.gcnnMain.ExecuteAdapter(strSQL.ToString,
+            Com01Err = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString,
                                                          wkSet,
                                                          "")
             If Com01Err <> 0 Then
@@ -138,19 +138,19 @@ Partial Public Class SalesReferenceForm
             strSQL.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON ")
             strSQL.AppendLine("   JB.JDATA_NO = UBL.JDATA_NO AND ")
             strSQL.AppendLine("   JB.JMEI_SEQ = UBL.JMEI_SEQ AND ")
-            strSQL.AppendLine("   JB.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   JB.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DK ON ")
             strSQL.AppendLine("   DK.DENKU_CD = UBL.DENKU_CD AND ")
-            strSQL.AppendLine("   DK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   DK.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS SK ON ")
             strSQL.AppendLine("   SK.SOUKO_CD = UBL.SOUKO_CD AND ")
-            strSQL.AppendLine("   SK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   SK.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M52_HIN AS HN ON ")
             strSQL.AppendLine("   HN.HIN_CD = UBL.HIN_CD AND ")
-            strSQL.AppendLine("   HN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   HN.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON ")
             strSQL.AppendLine("   HS.HIN_SYU_CD = UBL.HIN_SYU_CD AND ")
-            strSQL.AppendLine("   HS.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   HS.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KH ON ")
             strSQL.AppendLine("  (UBL.KAZEI_CD = KH.KAZEI) ")
             strSQL.AppendLine("WHERE ")
@@ -164,7 +164,7 @@ Partial Public Class SalesReferenceForm
 
             '実行
             wkSet = New DataSet
-            Com01Err = AppCommon.gcnnMain.ExecuteAdapter(strSQL.ToString,
+            Com01Err = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString,
                                                          wkSet,
                                                          "")
             If Com01Err <> 0 Then
@@ -187,7 +187,7 @@ Partial Public Class SalesReferenceForm
                     P_OneHd.GokeiKin += ONE_BD.IKKATUZEI
                     P_OneHd.Bd.Add(ONE_BD)  '見本の場合は商品、一括税、消費税全部
 
-                ElseIf CInt(wkSet.Tables(0).Rows(i)("LINE_NO")) >= AppCommon.gunyTAX_LAST_LINE_NO Then
+                ElseIf CInt(wkSet.Tables(0).Rows(i)("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                     P_OneHd.IKKATUZEI_Sum = P_OneHd.IKKATUZEI_Sum +
                                             CDec(wkSet.Tables(0).Rows(i)("IKKATUZEI"))
                 Else
@@ -201,8 +201,8 @@ Partial Public Class SalesReferenceForm
                     P_OneHd.ZEI_Sum = P_OneHd.ZEI_Sum +
                                       ONE_BD.ZEI
 
-                    If ONE_BD.LINE_NO < AppCommon.gunyNEBIKI_LAST_LINE_NO OrElse
-                       ONE_BD.LINE_NO >= AppCommon.gunyTAX_LAST_LINE_NO Then
+                    If ONE_BD.LINE_NO < FK01.gunyNEBIKI_LAST_LINE_NO OrElse
+                       ONE_BD.LINE_NO >= FK01.gunyTAX_LAST_LINE_NO Then
                         P_OneHd.KIN_Sum = P_OneHd.KIN_Sum +
                                           ONE_BD.KIN
                     End If
@@ -215,15 +215,15 @@ Partial Public Class SalesReferenceForm
                     P_OneHd.Gaika_Sum = P_OneHd.Gaika_Sum +
                                         ONE_BD.GAI_KIN
 
-                    If ONE_BD.LINE_NO >= AppCommon.gunyNEBIKI_LAST_LINE_NO AndAlso
-                       ONE_BD.LINE_NO < AppCommon.gunyTAX_LAST_LINE_NO Then
+                    If ONE_BD.LINE_NO >= FK01.gunyNEBIKI_LAST_LINE_NO AndAlso
+                       ONE_BD.LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
                         P_OneHd.NEBIKI_Sum = P_OneHd.NEBIKI_Sum +
                                              ONE_BD.KIN
                     End If
 
                     ' Only product lines are kept for display; discount lines show up only through
                     ' NEBIKI_Sum.
-                    If ONE_BD.LINE_NO < AppCommon.gunyNEBIKI_LAST_LINE_NO Then
+                    If ONE_BD.LINE_NO < FK01.gunyNEBIKI_LAST_LINE_NO Then
                         P_OneHd.Bd.Add(ONE_BD)
                     End If
                 End If
@@ -321,23 +321,23 @@ Partial Public Class SalesReferenceForm
             strSQL.AppendLine(" D11_URI_HD AS UH ")
             strSQL.AppendLine(" LEFT JOIN M27_TIKU AS TI ON ")
             strSQL.AppendLine("   TI.TIKU_CD = UH.TIKU_CD AND ")
-            strSQL.AppendLine("   TI.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   TI.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
             strSQL.AppendLine("   TN.TAN_CD = UH.TAN_CD AND ")
-            strSQL.AppendLine("   TN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
             strSQL.AppendLine("   JG.JIGYOU_CD = UH.JIGYOU_CD AND ")
-            strSQL.AppendLine("   JG.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ")
             strSQL.AppendLine("   TN2.TAN_CD = UH.INPMAN AND ")
-            strSQL.AppendLine("   TN2.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" UH.DATA_NO = " & PI_DataNo & " AND ")
-            strSQL.AppendLine(" UH.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+            strSQL.AppendLine(" UH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             '実行
             wkSet = New DataSet
-            Com01Err = AppCommon.gcnnMain.ExecuteAdapter(strSQL.ToString,
+            Com01Err = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString,
                                                          wkSet,
                                                          "")
             If Com01Err <> 0 Then
@@ -406,19 +406,19 @@ Partial Public Class SalesReferenceForm
             strSQL.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON ")
             strSQL.AppendLine("   JB.JDATA_NO = UB.JDATA_NO AND ")
             strSQL.AppendLine("   JB.JMEI_SEQ = UB.JMEI_SEQ AND ")
-            strSQL.AppendLine("   JB.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   JB.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DK ON ")
             strSQL.AppendLine("   DK.DENKU_CD = UB.DENKU_CD AND ")
-            strSQL.AppendLine("   DK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   DK.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS SK ON ")
             strSQL.AppendLine("   SK.SOUKO_CD = UB.SOUKO_CD AND ")
-            strSQL.AppendLine("   SK.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   SK.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M52_HIN AS HN ON ")
             strSQL.AppendLine("   HN.HIN_CD = UB.HIN_CD AND ")
-            strSQL.AppendLine("   HN.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   HN.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON ")
             strSQL.AppendLine("   HS.HIN_SYU_CD = UB.HIN_SYU_CD AND ")
-            strSQL.AppendLine("   HS.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+            strSQL.AppendLine("   HS.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
             strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KH ON ")
             strSQL.AppendLine("  (UB.KAZEI_CD = KH.KAZEI) ")
             strSQL.AppendLine("WHERE ")
@@ -429,7 +429,7 @@ Partial Public Class SalesReferenceForm
 
             '実行
             wkSet = New DataSet
-            Com01Err = AppCommon.gcnnMain.ExecuteAdapter(strSQL.ToString,
+            Com01Err = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString,
                                                          wkSet,
                                                          "")
             If Com01Err <> 0 Then
@@ -452,7 +452,7 @@ Partial Public Class SalesReferenceForm
                     P_OneHd.GokeiKin += ONE_BD.IKKATUZEI
                     P_OneHd.Bd.Add(ONE_BD)  '見本の場合は商品、一括税、消費税全部
 
-                ElseIf CInt(wkSet.Tables(0).Rows(i)("LINE_NO")) >= AppCommon.gunyTAX_LAST_LINE_NO Then
+                ElseIf CInt(wkSet.Tables(0).Rows(i)("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                     P_OneHd.IKKATUZEI_Sum = P_OneHd.IKKATUZEI_Sum +
                                             CDec(wkSet.Tables(0).Rows(i)("IKKATUZEI"))
                 Else
@@ -464,8 +464,8 @@ Partial Public Class SalesReferenceForm
                     P_OneHd.ZEI_Sum = P_OneHd.ZEI_Sum +
                                       ONE_BD.ZEI
 
-                    If ONE_BD.LINE_NO < AppCommon.gunyNEBIKI_LAST_LINE_NO OrElse
-                       ONE_BD.LINE_NO >= AppCommon.gunyTAX_LAST_LINE_NO Then
+                    If ONE_BD.LINE_NO < FK01.gunyNEBIKI_LAST_LINE_NO OrElse
+                       ONE_BD.LINE_NO >= FK01.gunyTAX_LAST_LINE_NO Then
                         P_OneHd.KIN_Sum = P_OneHd.KIN_Sum +
                                           ONE_BD.KIN
                     End If
@@ -477,13 +477,13 @@ Partial Public Class SalesReferenceForm
                     P_OneHd.Gaika_Sum = P_OneHd.Gaika_Sum +
                                         ONE_BD.GAI_KIN
 
-                    If ONE_BD.LINE_NO >= AppCommon.gunyNEBIKI_LAST_LINE_NO AndAlso
-                       ONE_BD.LINE_NO < AppCommon.gunyTAX_LAST_LINE_NO Then
+                    If ONE_BD.LINE_NO >= FK01.gunyNEBIKI_LAST_LINE_NO AndAlso
+                       ONE_BD.LINE_NO < FK01.gunyTAX_LAST_LINE_NO Then
                         P_OneHd.NEBIKI_Sum = P_OneHd.NEBIKI_Sum +
                                              ONE_BD.KIN
                     End If
 
-                    If ONE_BD.LINE_NO < AppCommon.gunyNEBIKI_LAST_LINE_NO Then
+                    If ONE_BD.LINE_NO < FK01.gunyNEBIKI_LAST_LINE_NO Then
                         P_OneHd.Bd.Add(ONE_BD)
                     End If
                 End If

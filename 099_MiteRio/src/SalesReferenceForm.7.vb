@@ -7,7 +7,7 @@ Imports GrapeCity.Win.Editors.Fields
 Imports System.Data.SqlClient
 
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "ç·å½¢å¤ "
 

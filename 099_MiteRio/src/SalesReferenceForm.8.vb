@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     '----------------------------------------------------------------------

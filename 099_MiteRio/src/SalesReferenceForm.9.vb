@@ -1,5 +1,5 @@
 Partial Public Class SalesReferenceForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     'ビルド用
 
 #Region "定数宣言（非公開）"
@@ -110,11 +110,11 @@ Partial Public Class SalesReferenceForm
         Try
             PO_ErrMsg = ""
 
-            nTukaIdx = SalesModule.FK25_GetTukaIdx(_currencyList, PI_TukaCd)
+            nTukaIdx = MDL_FK25.FK25_GetTukaIdx(_currencyList, PI_TukaCd)
             ' For an unknown currency code the index is negative, so both foreign-currency columns
             ' show 0 decimal places.
             If nTukaIdx >= 0 Then
-                Dim WorkTuka As SalesModule.CurrencyInfo
+                Dim WorkTuka As MDL_FK25.CurrencyInfo
                 WorkTuka = _currencyList(nTukaIdx)
                 nTankaKeta = WorkTuka.TANKA_KETA
                 nKinKeta = WorkTuka.KIN_KETA
@@ -160,7 +160,7 @@ Partial Public Class SalesReferenceForm
                     SpdComm.SetCellValue_String(spd1_Main, PnTmp + .Fld(SheetFieldId.KIKAKU).Dan, .Fld(SheetFieldId.KIKAKU).Retu, PI_Bd(IDX_Bd).KIKAKU, False)
                     ' Warehouse cells are written only when the warehouse option is Ari. Otherwise
                     ' they are left as they are.
-                    If (AppCommon.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari) Then
+                    If (FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari) Then
                         SpdComm.SetCellValue_String(spd1_Main, PnTmp + .Fld(SheetFieldId.SOUKO_CD).Dan, .Fld(SheetFieldId.SOUKO_CD).Retu, PI_Bd(IDX_Bd).SOUKO_CD, False)      ' UPD 2007.01.17 倉庫コードと文字列に変更
                         SpdComm.SetCellValue_String(spd1_Main, PnTmp + .Fld(SheetFieldId.SOUKO_RM).Dan, .Fld(SheetFieldId.SOUKO_RM).Retu, PI_Bd(IDX_Bd).SOUKO_RM, False)
                     End If
@@ -170,7 +170,7 @@ Partial Public Class SalesReferenceForm
 
                     ' Units-per-case and case count are written only when that option is Ari.
                     ' Otherwise those cells are not touched.
-                    If (AppCommon.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari) Then
+                    If (FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari) Then
                         SpdComm.SetCellValue_Decimal(spd1_Main, PnTmp + .Fld(SheetFieldId.IRI_SUR).Dan, .Fld(SheetFieldId.IRI_SUR).Retu, PI_Bd(IDX_Bd).IRI_SUR, False)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PnTmp + .Fld(SheetFieldId.CASE_SUR).Dan, .Fld(SheetFieldId.CASE_SUR).Retu, PI_Bd(IDX_Bd).CASE_SUR, False)
                     End If

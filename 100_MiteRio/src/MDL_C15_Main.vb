@@ -57,7 +57,7 @@ Module MDL_C15_Main
     Public m_listFbNyukinSearch As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) 'FBデータ入金取込で適切なレコードを選択出来ない場合
     Public m_listSyosuKeta As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '小数点以下のの取扱区分
     Public m_listPrdKaisoCount As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '原価集計で階層コードが段ずれ
-    Public gcnnWebReportOp As WebReportConnection
+    Public gcnnWebReportOp As Com01
 
     <STAThread()>
     Public Sub Main()

@@ -332,15 +332,15 @@ Module OperatingSettings
 
                         '会計ソフトを使用可能にする
                         Select Case CInt(PI_ValNew_zensya(intCnt))
-                            Case Definitions.genmKaikeiSoft.Yayoi
+                            Case FKDef.genmKaikeiSoft.Yayoi
                                 '弥生会計を使用可能にする
                                 If Update_C12_PROGRAM("", "C81", 1, PO_ErrMsg) < 0 Then Exit Try
                                 If Update_C12_PROGRAM("", "F21", 1, PO_ErrMsg) < 0 Then Exit Try
-                            Case Definitions.genmKaikeiSoft.Bugyo_i
+                            Case FKDef.genmKaikeiSoft.Bugyo_i
                                 '奉行iシリーズを使用可能にする
                                 If Update_C12_PROGRAM("", "C83", 1, PO_ErrMsg) < 0 Then Exit Try
                                 If Update_C12_PROGRAM("", "F23", 1, PO_ErrMsg) < 0 Then Exit Try
-                            Case Definitions.genmKaikeiSoft.Daijin
+                            Case FKDef.genmKaikeiSoft.Daijin
                                 '大蔵大臣を使用可能にする
                                 If Update_C12_PROGRAM("", "C84", 1, PO_ErrMsg) < 0 Then Exit Try
                                 If Update_C12_PROGRAM("", "F24", 1, PO_ErrMsg) < 0 Then Exit Try

@@ -102,12 +102,12 @@ Partial Public Class OperationSettingsForm
     '-- 機能   : 選択した場合にイベントが発生します.
     Private Sub cboKAIKEI_SOFT_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboKAIKEI_SOFT.SelectedIndexChanged
 
-        Dim intRet As Definitions.genmKaikeiSoft
+        Dim intRet As FKDef.genmKaikeiSoft
 
         ' Each item's Tag holds a genmKaikeiSoft value.
         intRet = CInt(cboKAIKEI_SOFT.SelectedItem.Tag)
 
-        If intRet = Definitions.genmKaikeiSoft.Bugyo_i Then  ' i の場合は奉行連動ごとのグループを表示しないようにする
+        If intRet = FKDef.genmKaikeiSoft.Bugyo_i Then  ' i の場合は奉行連動ごとのグループを表示しないようにする
             ' 2014/07/18 勘定奉行i10/23お急ぎ対応バックアップ該当バージョン表示　start　-----
             _bugyoGroup.Visible = True
             Department21Panel.Visible = False
@@ -212,7 +212,7 @@ Partial Public Class OperationSettingsForm
     ''' Either text box changing rebuilds the link, so it always reflects both current values.
     ''' </summary>
     Private Sub txtFAQ_VerNo_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtFAQ_UserId.TextChanged, txtFAQ_VerNo.TextChanged
-        lblFAQ_Url.Text = CommonFunctions.GetFAQ_Url(txtFAQ_VerNo.Text, txtFAQ_UserId.Text)
+        lblFAQ_Url.Text = FK01.GetFAQ_Url(txtFAQ_VerNo.Text, txtFAQ_UserId.Text)
     End Sub
 
 #Region "機能: ラベル 「lblFAQ_Url」 - LinkClicked"

@@ -1,5 +1,5 @@
 Partial Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents bgWorkerHyoji As System.ComponentModel.BackgroundWorker
     Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev

@@ -8,7 +8,7 @@ Imports GrapeCity.Win.Editors
 Imports System.Drawing
 
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private m_SpdMouseDownFlg As Boolean = False                               'スプレッドマウスボタン押下フラグ
 

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub spdMain_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles spdMain.Enter, FpSpread1.Enter
 
@@ -344,7 +344,7 @@ Partial Public Class OperationSettingsForm
                     .Cells(m_curRow, 4).Text = CStr(m_cmbFrom.SelectedItem.Tag) 'CNT00000
                 ElseIf TypeOf m_curEditor Is GrapeCity.Win.Editors.GcDateTime Then
                     ' Column 3 gets the formatted date, and column 4 gets the editor's raw text.
-                    .Cells(m_curRow, 3).Text = CommonFormatter.Com06_DayFmt(Trim(m_curEditor.Text))           'CNT00000
+                    .Cells(m_curRow, 3).Text = Com06.Com06_DayFmt(Trim(m_curEditor.Text))           'CNT00000
                     .Cells(m_curRow, 4).Text = Trim(m_curEditor.Text) 'CNT00000
                 Else
                     .Cells(m_curRow, 3).Text = Trim(m_curEditor.Text)                 'CNT00000
@@ -356,7 +356,7 @@ Partial Public Class OperationSettingsForm
                 ' Column 2 holds the value the row had before editing. Any difference from column
                 ' 4 marks the row as changed. The highlight is only set here, never cleared.
                 If WW_COL <> .Cells(m_curRow, 4).Text Then
-                    .RowHeader.Rows(m_curRow).BackColor = ColorSettings.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                 End If
             End With
 

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''操作対象の行番号
 
@@ -158,7 +158,7 @@ Partial Public Class OperationSettingsForm
 
             ' The item is selected from the current text in column 4 of the target row, so the
             ' combo opens showing the saved setting.
-            ComboHelper.FK04_GetComboSelectIndex(cboItiranCombo, _
+            FK04.FK04_GetComboSelectIndex(cboItiranCombo, _
                                           spdMain.ActiveSheet.Cells(PI_Row, 4).Text, _
                                           True, 0, 0)
 

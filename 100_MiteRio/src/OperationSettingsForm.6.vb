@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "表示処理"
@@ -55,7 +55,7 @@ Partial Public Class OperationSettingsForm
 
                 SubChangeMode(MyMode.InitErr)
                 '初期表示中にエラーが発生した場合
-                CommonFunctions.FK01_FncToTopGamenEx(Me.Handle, strMSG)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strMSG)
                 Exit Sub
 
             End If
@@ -160,7 +160,7 @@ Partial Public Class OperationSettingsForm
                         iCnt += 1
                         .RowHeader.Cells(I, 0).Text = iCnt
                     End If
-                    .RowHeader.Rows(I).BackColor = CommonFunctions.gcolorLabelBack
+                    .RowHeader.Rows(I).BackColor = FK01.gcolorLabelBack
                 Next
 
             End With
@@ -375,7 +375,7 @@ Partial Public Class OperationSettingsForm
             ' Only -255 counts as failure here; KousinUnyo returns either -255 or 0, and an
             ' exception in DoWork leaves the -255 set at its start.
             If CInt(e.Result) = -255 Then
-                CommonFunctions.FK01_FncToTopGamenEx(Me.Handle, strMSG)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strMSG)
                 Exit Sub
             Else
 
@@ -476,7 +476,7 @@ Partial Public Class OperationSettingsForm
                 lstUnyoVal1.Add(txtOpelogSaveMo.Text)
 
                 ' 運用ログ
-                CommonFunctions.FK01_WriteOpeLog("設定", "設定後のログ保持期間: " & txtOpelogSaveMo.Text & "ヶ月")
+                FK01.FK01_WriteOpeLog("設定", "設定後のログ保持期間: " & txtOpelogSaveMo.Text & "ヶ月")
 
             End If
 
@@ -572,7 +572,7 @@ Partial Public Class OperationSettingsForm
                 m_nykAddDenkuList.Add(typAddDenku)
 
                 ' 運用ログ
-                CommonFunctions.FK01_WriteOpeLog("更新", "追加入金伝区　" & "振込型１ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
+                FK01.FK01_WriteOpeLog("更新", "追加入金伝区　" & "振込型１ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
             End If
 
             tmpChkSiyo = If(chkNykFuriDenku_Siyo_2.Checked = True, "1", "0")
@@ -581,7 +581,7 @@ Partial Public Class OperationSettingsForm
                 m_nykAddDenkuList.Add(typAddDenku)
 
                 ' 運用ログ
-                CommonFunctions.FK01_WriteOpeLog("更新", "追加入金伝区　" & "振込型２ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
+                FK01.FK01_WriteOpeLog("更新", "追加入金伝区　" & "振込型２ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
             End If
 
             tmpChkSiyo = If(chkNykNebiDenku_Siyo_1.Checked = True, "1", "0")
@@ -590,7 +590,7 @@ Partial Public Class OperationSettingsForm
                 m_nykAddDenkuList.Add(typAddDenku)
 
                 ' 運用ログ
-                CommonFunctions.FK01_WriteOpeLog("更新", "追加入金伝区　" & "値引型１ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
+                FK01.FK01_WriteOpeLog("更新", "追加入金伝区　" & "値引型１ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
             End If
 
             tmpChkSiyo = If(chkNykNebiDenku_Siyo_2.Checked = True, "1", "0")
@@ -599,7 +599,7 @@ Partial Public Class OperationSettingsForm
                 m_nykAddDenkuList.Add(typAddDenku)
 
                 ' 運用ログ
-                CommonFunctions.FK01_WriteOpeLog("更新", "追加入金伝区　" & "値引型２ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
+                FK01.FK01_WriteOpeLog("更新", "追加入金伝区　" & "値引型２ 使用区分：" & If(typAddDenku.UsageFlag = 1, "使用する", "使用しない") & "  略名:" & typAddDenku.DENKU_RM)
             End If
 
 

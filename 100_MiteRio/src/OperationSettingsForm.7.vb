@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports System.Data.SqlClient
 
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "更新処理(初期化データ持ちなど)"
     ''' <summary>
@@ -142,13 +142,13 @@ Partial Public Class OperationSettingsForm
     ''' <remarks>Form初期表示時にデフォルトデータを設定する</remarks>
     Private Sub SetCtrlSonota()
 
-        Dim arrDenkuList() As VoucherService.gtypFK07Denku = Nothing
+        Dim arrDenkuList() As FK07.gtypFK07Denku = Nothing
         Dim strGyoshuKbcd As String = "6"  '業種区分
         Dim cmbDenku As Ctl_GcColorCombo = Nothing
         Dim strDnkCd As String = ""
 
         '***伝区一覧読込
-        VoucherService.FK07_SetDenkuLst(strGyoshuKbcd, arrDenkuList, cmbDenku, strDnkCd, -1, "", False)
+        FK07.FK07_SetDenkuLst(strGyoshuKbcd, arrDenkuList, cmbDenku, strDnkCd, -1, "", False)
 
         '***伝区設定
         For i As Int32 = 0 To arrDenkuList.Length - 1
@@ -158,28 +158,28 @@ Partial Public Class OperationSettingsForm
             Select Case strDnkCd
                 '手数料課金(自行宛て)
                 Case "61W"
-                    chkNykFuriDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On)
-                    chkNykFuriDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On, "1", "0")
+                    chkNykFuriDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
+                    chkNykFuriDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
                     txtNykFuriDenku_Rm_1.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykFuriDenku_Rm_1.Tag = arrDenkuList(i).DENKU_RM.Trim
                     '手数料課金(自行宛て)(家賃)
                 Case "61X"
-                    chkNykFuriDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On)
-                    chkNykFuriDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On, "1", "0")
+                    chkNykFuriDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
+                    chkNykFuriDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
                     txtNykFuriDenku_Rm_2.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykFuriDenku_Rm_2.Tag = arrDenkuList(i).DENKU_RM.Trim
                     'NI為替差損/NI為替差益
                 Case "61Y"
 
-                    chkNykNebiDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On)
-                    chkNykNebiDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On, "1", "0")
+                    chkNykNebiDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
+                    chkNykNebiDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
                     txtNykNebiDenku_Rm_1.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykNebiDenku_Rm_1.Tag = arrDenkuList(i).DENKU_RM.Trim
                     'NI為替差損/NI為替差益(家賃)
                 Case "61Z"
 
-                    chkNykNebiDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On)
-                    chkNykNebiDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = Definitions.genmSiyoKbn.On, "1", "0")
+                    chkNykNebiDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
+                    chkNykNebiDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
                     txtNykNebiDenku_Rm_2.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykNebiDenku_Rm_2.Tag = arrDenkuList(i).DENKU_RM.Trim
                 Case Else
@@ -286,7 +286,7 @@ Partial Public Class OperationSettingsForm
                     If cmb IsNot Nothing Then
                         ' Selects the item matching UNYO_VAL. Tag keeps the loaded value for the
                         ' change check in SetKousinList_kaisyaAll.
-                        ComboHelper.FK04_GetComboSelectIndex(cmb, dr.Item("UNYO_VAL"), True, 0, 0)
+                        FK04.FK04_GetComboSelectIndex(cmb, dr.Item("UNYO_VAL"), True, 0, 0)
                         cmb.Tag = CStr(dr.Item("UNYO_VAL"))
                     End If
                     If txt IsNot Nothing Then
@@ -379,7 +379,7 @@ Partial Public Class OperationSettingsForm
                 If lblCaption IsNot Nothing Then lblCaption.Visible = True
                 lblTitle_chk.Text = (Trim(dr.Item("KEY_NM")))
                 If cmb IsNot Nothing Then
-                    ComboHelper.FK04_GetComboSelectIndex(cmb, dr.Item("UNYO_VAL"), True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cmb, dr.Item("UNYO_VAL"), True, 0, 0)
                     cmb.Tag = CStr(dr.Item("UNYO_VAL"))
                 End If
                 lblCaption.Text = Trim(dr.Item("CAPTION"))
@@ -425,7 +425,7 @@ Partial Public Class OperationSettingsForm
 
         ' Must run after both FAQ fields are filled, since the URL is built from their current
         ' text.
-        lblFAQ_Url.Text = CommonFunctions.GetFAQ_Url(Me.txtFAQ_VerNo.Text, Me.txtFAQ_UserId.Text)
+        lblFAQ_Url.Text = FK01.GetFAQ_Url(Me.txtFAQ_VerNo.Text, Me.txtFAQ_UserId.Text)
 
         'WEBレポート：契約者ID
         dr = PO_dt.Rows.Find("WR_KEIYAKU_ID")

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '====================================================================
     ' 項目チェック
@@ -159,8 +159,8 @@ Partial Public Class OperationSettingsForm
                             ' prompt runs inside the row loop, so a Yes can still be followed by
                             ' an error on a later row.
                             If Field <> m_Old_sZaikoKaisiYmd Then
-                                If MessageBox.Show("開始在庫日が「" & CommonFormatter.Com06_DayFmt(m_Old_sZaikoKaisiYmd).PadLeft(8) & "」から" &
-                                                   "「" & CommonFormatter.Com06_DayFmt(Field).PadLeft(8) & "」に変更されました。" & vbCrLf &
+                                If MessageBox.Show("開始在庫日が「" & Com06.Com06_DayFmt(m_Old_sZaikoKaisiYmd).PadLeft(8) & "」から" &
+                                                   "「" & Com06.Com06_DayFmt(Field).PadLeft(8) & "」に変更されました。" & vbCrLf &
                                                    "この内容で更新してもよろしいですか？",
                                                    "運用設定",
                                                    MessageBoxButtons.YesNo, MessageBoxIcon.Question,
@@ -316,7 +316,7 @@ Partial Public Class OperationSettingsForm
 
                 ' This replaces the module-wide connection object every time the check reaches
                 ' here, even if the later contract lookup fails.
-                MDL_C15_Main.gcnnWebReportOp = New WebReportConnection()
+                MDL_C15_Main.gcnnWebReportOp = New Com01()
 
                 Dim iRet As Integer = MDL_C15_Main.gcnnWebReportOp.SetConnectionString(strCon, "")
                 ' A negative result is the failure signal, and the reason text is taken from the
@@ -325,7 +325,7 @@ Partial Public Class OperationSettingsForm
                     strMsg = MDL_C15_Main.gcnnWebReportOp.ErrorMessage
                     Exit Try
                 End If
-                MDL_C15_Main.gcnnWebReportOp.m_logDir = CommonFunctions.gstrMyLogDirNm
+                MDL_C15_Main.gcnnWebReportOp.m_logDir = FK01.gstrMyLogDirNm
 
                 '--------------------------------------------------------------------------------------------------
                 '　WebReport契約者マスターの検索処理
@@ -426,7 +426,7 @@ Partial Public Class OperationSettingsForm
         MDL_C15_Main.m_listHikazeiUriCd.Clear()
         MDL_C15_Main.m_listKazeiSirCd.Clear()
         MDL_C15_Main.m_listHikazeiSirCd.Clear()
-        Dim lstKazei As New List(Of TaxCalculator.gtypKazeiHd)
+        Dim lstKazei As New List(Of Com07.gtypKazeiHd)
         MDL_C15_Main._taxCalculator.GetMstLst(lstKazei, False, errMsg, True)
         For i As Integer = 0 To lstKazei.Count - 1
             ' Each sales row goes into both the taxable and the non-taxable sales lists, and each

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------
     '　メソッド名　：運用設定画面表示値設定
@@ -33,7 +33,7 @@ Partial Public Class OperationSettingsForm
                 ' all of them together.
                 Case "KAISI_YMD"
                     '開始日
-                    PI_Sheet.Cells(PI_Row, 3).Text = CommonFormatter.Com06_DayFmt(PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = Com06.Com06_DayFmt(PI_UnyoVal)
 
                 Case "KESSAN_MD"
                     '決算月
@@ -42,12 +42,12 @@ Partial Public Class OperationSettingsForm
                 Case "INP_MIN_YMD",
                      "INP_MIN_YMD_JYUHTU"
                     '入力可能日付(最小)
-                    PI_Sheet.Cells(PI_Row, 3).Text = CommonFormatter.Com06_DayFmt(PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = Com06.Com06_DayFmt(PI_UnyoVal)
 
                 Case "INP_MAX_YMD",
                      "INP_MAX_YMD_JYUHTU"
                     '入力可能日付(最大)
-                    PI_Sheet.Cells(PI_Row, 3).Text = CommonFormatter.Com06_DayFmt(PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = Com06.Com06_DayFmt(PI_UnyoVal)
 
                 ' Coded settings are turned into display names by looking up the stored code in
                 ' the matching list. Each key must be paired with its own list, or the wrong name
@@ -225,7 +225,7 @@ Partial Public Class OperationSettingsForm
 
                 Case "ZAIKO_KAISI_YMD"
                     '在庫開始日
-                    PI_Sheet.Cells(PI_Row, 3).Text = CommonFormatter.Com06_DayFmt(PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = Com06.Com06_DayFmt(PI_UnyoVal)
 
                 ' The stored code is shown through its own list, like the other coded settings.
                 Case "PRD_KAISO_COUNT"
@@ -236,7 +236,7 @@ Partial Public Class OperationSettingsForm
                      "SHA_SIM_YMD",
                      "DLT_LOG_YMD",
                      "DLT_SETL_YMD"
-                    PI_Sheet.Cells(PI_Row, 3).Text = CommonFormatter.Com06_DayFmt(PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = Com06.Com06_DayFmt(PI_UnyoVal)
 
                 ' Shown as stored, with no list lookup or formatting.
                 Case "MST_SEARCH_TOP",

@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class OperationSettingsForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'System.Windows.Forms.Form からの継承をオーバーライドしてコンポーネントの一覧をクリーンアップします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -121,7 +121,7 @@ Partial Public Class OperationSettingsForm
     Private m_curEditor As System.Windows.Forms.Control
     'card added 20150508 END
 
-    Private _bugyoConnection As WebReportConnection
+    Private _bugyoConnection As Com01
     ''' <summary>
     ''' Starts False until set. A Boolean field can never be Nothing in VB, so readers need no null
     ''' check.

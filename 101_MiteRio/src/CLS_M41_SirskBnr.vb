@@ -15,12 +15,12 @@ Public Class CLS_M41_SirskBnr
     '-----------------------------------------------------------------------------------------------------------------
     ' 変数定義
     '-----------------------------------------------------------------------------------------------------------------
-    Public Database As DatabaseAccess
+    Public Database As Com01
 
     '-----------------------------------------------------------------------------------------------------------------
     ' 初期処理
     '-----------------------------------------------------------------------------------------------------------------
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
 
         '共通クラスの初期化
         If PI_Com01 Is Nothing Then
@@ -39,7 +39,7 @@ Public Class CLS_M41_SirskBnr
     '-----------------------------------------------------------------------------------------------------------------
     Public Function GetSirskBnr(ByVal PI_Kbn As String, ByRef PO_DataList As List(Of MasterDefinitions.ProductClassRecord), ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
-        Dim com01ret As CommonDefs.Com01Err
+        Dim com01ret As Com01Def.Com01Err
         Dim DataSet As DataSet = Nothing
         Dim stTypBnr As New MasterDefinitions.ProductClassRecord
 
@@ -70,12 +70,12 @@ Public Class CLS_M41_SirskBnr
             com01ret = Database.ExecuteAdapter(SqlStr, DataSet, "")
 
             '読込に失敗した場合
-            If com01ret < CommonDefs.Com01Err.Ok Then
+            If com01ret < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入先分類マスタの読み込みに失敗しました。"
                 Exit Try
 
                 'データがない場合
-            ElseIf com01ret = CommonDefs.Com01Err.Inv Then
+            ElseIf com01ret = Com01Def.Com01Err.Inv Then
                 ' 15 means no rows; the list was already cleared, so callers see it empty.
                 GetSirskBnr = 15
 
@@ -157,7 +157,7 @@ Public Class CLS_M41_SirskBnr
     '-----------------------------------------------------------------------------------------------------------------
     Public Function GetSirskBnr(ByRef PI_Kbn As String, ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
-        Dim com01ret As CommonDefs.Com01Err
+        Dim com01ret As Com01Def.Com01Err
 
         'リターン値の初期化
         GetSirskBnr = -255
@@ -181,12 +181,12 @@ Public Class CLS_M41_SirskBnr
             com01ret = Database.ExecuteAdapter(SqlStr, PO_Ds, PI_TableNm)
 
             '読込に失敗した場合
-            If com01ret < CommonDefs.Com01Err.Ok Then
+            If com01ret < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入先分類マスタの読み込みに失敗しました。"
                 Exit Try
 
                 'データがない場合
-            ElseIf com01ret = CommonDefs.Com01Err.Inv Then
+            ElseIf com01ret = Com01Def.Com01Err.Inv Then
                 ' 15 means no rows, in line with the list overload.
                 GetSirskBnr = 15
 
@@ -256,7 +256,7 @@ Public Class CLS_M41_SirskBnr
         End If
 
         '会社コード
-        strSqlStr += " SKB.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+        strSqlStr += " SKB.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
         ' Rows come back by class and then code, which also decides which row GetOneSirskBnr takes
         ' when a filter is left empty.
@@ -278,7 +278,7 @@ Public Class CLS_M41_SirskBnr
     Public Function GetOneSirskBnr(ByVal PI_Kbn As String, ByVal PI_Cd As String,
                                    ByRef PO_Data As MasterDefinitions.ProductClassRecord, ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
-        Dim com01ret As CommonDefs.Com01Err
+        Dim com01ret As Com01Def.Com01Err
         Dim DataSet As DataSet = Nothing
 
         'リターン値の初期化
@@ -297,12 +297,12 @@ Public Class CLS_M41_SirskBnr
             com01ret = Database.ExecuteAdapter(SqlStr, DataSet, "")
 
             '読込に失敗した場合
-            If com01ret < CommonDefs.Com01Err.Ok Then
+            If com01ret < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入先分類マスタの読み込みに失敗しました。"
                 Exit Try
 
                 '該当データがない場合
-            ElseIf com01ret = CommonDefs.Com01Err.Inv Then
+            ElseIf com01ret = Com01Def.Com01Err.Inv Then
                 GetOneSirskBnr = 15
 
                 DataSet.Dispose()
@@ -357,7 +357,7 @@ Public Class CLS_M41_SirskBnr
         Dim bolTran As Boolean = False          '更新に使用するトランザクション管理フラグ
         Dim strSqlStr As String
         Dim intRet As Integer
-        Dim com01ret As CommonDefs.Com01Err
+        Dim com01ret As Com01Def.Com01Err
 
         'リターン値の初期化
         FncInsert = -255
@@ -373,7 +373,7 @@ Public Class CLS_M41_SirskBnr
                 ' decides its outcome.
                 com01ret = Database.BeginTrans()
 
-                If com01ret <> CommonDefs.Com01Err.Ok Then
+                If com01ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -392,22 +392,22 @@ Public Class CLS_M41_SirskBnr
             strSqlStr += " INPMAN, "
             strSqlStr += " CNTER "
             strSqlStr += ") VALUES ("
-            strSqlStr += "'" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "', "                               '会社コード  : KAISYA_CD
+            strSqlStr += "'" & Replace(FK01.gstrKaiCd, "'", "''") & "', "                               '会社コード  : KAISYA_CD
             strSqlStr += "'" & Replace(PI_AddStruct.KBN, "'", "''") & "', "                             '区分        : SIRSK_BNR_KBN
             strSqlStr += "'" & Replace(PI_AddStruct.CD, "'", "''") & "', "                              'コード      : SIRSK_BNR_CD
             ' The N prefix keeps Unicode characters in the name intact.
-            strSqlStr += "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.NM, False) & "', "                             '名称        : SIRSK_BNR_NM
+            strSqlStr += "N'" & Com06.Com06_ForSql(PI_AddStruct.NM, False) & "', "                             '名称        : SIRSK_BNR_NM
             ' An empty date falls back to the database server time, so stored dates follow the
             ' server clock rather than the client's.
             If PI_AddStruct.TRK_YMD <> "" Then                                      '登録年月日  : TRK_YMD
                 strSqlStr += "'" & Replace(PI_AddStruct.TRK_YMD, "'", "''") & "', "
             Else
-                strSqlStr += " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSqlStr += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             If PI_AddStruct.MNT_YMD <> "" Then                                      '最終変更日  : MNT_YMD
                 strSqlStr += "'" & Replace(PI_AddStruct.MNT_YMD, "'", "''") & "', "
             Else
-                strSqlStr += " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSqlStr += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             strSqlStr += "'" & Replace(PI_AddStruct.INPMAN, "'", "''") & "', "                          '入力担当者  : INPMAN
             ' A new record starts at counter 0, the value a later FncUpdate must present to pass
@@ -419,19 +419,19 @@ Public Class CLS_M41_SirskBnr
 
             com01ret = Database.RunSql(strSqlStr, intRet)
             '仕入先分類マスタに対する書込に失敗した場合
-            If com01ret = CommonDefs.Com01Err.PrKeyErr Then
+            If com01ret = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_AddStruct.KBN & "]、仕入先分類コード[" & PI_AddStruct.CD & "])"
                 FncInsert = -100
                 Exit Try
 
-            ElseIf com01ret = CommonDefs.Com01Err.LockErr Then
+            ElseIf com01ret = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_AddStruct.KBN & "]、仕入先分類コード[" & PI_AddStruct.CD & "])"
                 FncInsert = -115
                 Exit Try
 
-            ElseIf com01ret <> CommonDefs.Com01Err.Ok Then
+            ElseIf com01ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入先分類マスタの追加に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_AddStruct.KBN & "]、仕入先分類コード[" & PI_AddStruct.CD & "])"
                 Exit Try
@@ -482,7 +482,7 @@ Public Class CLS_M41_SirskBnr
 
         Dim bolTran As Boolean = False          '更新に使用するトランザクション管理フラグ
         Dim strSqlStr As String
-        Dim com01ret As CommonDefs.Com01Err
+        Dim com01ret As Com01Def.Com01Err
         Dim vIntrn As Integer
         Dim vIntery As Integer
 
@@ -499,7 +499,7 @@ Public Class CLS_M41_SirskBnr
                 ' the UPDATE is committed.
                 com01ret = Database.BeginTrans()
 
-                If com01ret <> CommonDefs.Com01Err.Ok Then
+                If com01ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -520,11 +520,11 @@ Public Class CLS_M41_SirskBnr
 
             strSqlStr = ""
             strSqlStr = "UPDATE M41_SIRSK_BNR SET "
-            strSqlStr += " SIRSK_BNR_NM = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.NM, False) & "', "                             '名称        : SIRSK_BNR_NM
+            strSqlStr += " SIRSK_BNR_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.NM, False) & "', "                             '名称        : SIRSK_BNR_NM
             If PI_UpdStruct.MNT_YMD <> "" Then                                      '最終変更日  : MNT_YMD
                 strSqlStr += " MNT_YMD = '" & Replace(PI_UpdStruct.MNT_YMD, "'", "''") & "', "
             Else
-                strSqlStr += " MNT_YMD = '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSqlStr += " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             strSqlStr += " INPMAN = '" & Replace(PI_UpdStruct.INPMAN, "'", "''") & "', "                          '入力担当者  : INPMAN
             ' Raising the counter on every update is what lets FncLockMyRec catch a concurrent
@@ -533,19 +533,19 @@ Public Class CLS_M41_SirskBnr
             strSqlStr += "WHERE "
             strSqlStr += " SIRSK_BNR_KBN = '" & Replace(PI_UpdStruct.KBN, "'", "''") & "' AND "         '仕入先分類区分 : SIRSK_BNR_KBN
             strSqlStr += " SIRSK_BNR_CD = '" & Replace(PI_UpdStruct.CD, "'", "''") & "' AND "           '仕入先分類コード: SIRSK_BNR_CD
-            strSqlStr += " KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "                   '会社コード     : KAISYA_CD
+            strSqlStr += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "                   '会社コード     : KAISYA_CD
 
             vIntery = 0 'クリア
 
             com01ret = Database.RunSql(strSqlStr, vIntery)
 
             '仕入先分類マスタに対する更新に失敗した場合
-            If com01ret = CommonDefs.Com01Err.LockErr Then
+            If com01ret = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_UpdStruct.KBN & "]、仕入先分類コード[" & PI_UpdStruct.CD & "])"
                 FncUpdate = -115
                 Exit Try
-            ElseIf com01ret <> CommonDefs.Com01Err.Ok Then
+            ElseIf com01ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入先分類マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_UpdStruct.KBN & "]、仕入先分類コード[" & PI_UpdStruct.CD & "])"
                 Exit Try
@@ -595,7 +595,7 @@ Public Class CLS_M41_SirskBnr
 
         Dim bolTran As Boolean = False          '更新に使用するトランザクション管理フラグ
         Dim strSqlStr As String
-        Dim com01ret As CommonDefs.Com01Err
+        Dim com01ret As Com01Def.Com01Err
         Dim intRtn As Integer
 
         'リターン値の初期化
@@ -624,7 +624,7 @@ Public Class CLS_M41_SirskBnr
                 ' opens one.
                 com01ret = Database.BeginTrans()
 
-                If com01ret <> CommonDefs.Com01Err.Ok Then
+                If com01ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -647,17 +647,17 @@ Public Class CLS_M41_SirskBnr
             strSqlStr += "WHERE "
             strSqlStr += " SIRSK_BNR_KBN = '" & Replace(PI_Kbn, "'", "''") & "' AND "         '仕入先分類区分 : SIRSK_BNR_KBN
             strSqlStr += " SIRSK_BNR_CD = '" & Replace(PI_Cd, "'", "''") & "' AND "           '仕入先分類コード: SIRSK_BNR_CD
-            strSqlStr += " KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "         '会社コード     : KAISYA_CD
+            strSqlStr += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "         '会社コード     : KAISYA_CD
 
             com01ret = Database.RunSql(strSqlStr, 0)
 
             '仕入先分類マスタに対する更新に失敗した場合
-            If com01ret = CommonDefs.Com01Err.LockErr Then
+            If com01ret = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_Kbn & "]、仕入先分類コード[" & PI_Cd & "])"
                 FncDelete = -115
                 Exit Try
-            ElseIf com01ret <> CommonDefs.Com01Err.Ok Then
+            ElseIf com01ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入先分類マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_Kbn & "]、仕入先分類コード[" & PI_Cd & "])"
                 Exit Try
@@ -704,7 +704,7 @@ Public Class CLS_M41_SirskBnr
     Public Function FncLockMyRec(ByVal PI_Kbn As String, ByVal PI_Cd As String,
                                  ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
         Dim SqlStr As String
-        Dim com01ret As CommonDefs.Com01Err
+        Dim com01ret As Com01Def.Com01Err
         Dim DataSet As DataSet = Nothing
 
         'リターン値の初期化
@@ -722,20 +722,20 @@ Public Class CLS_M41_SirskBnr
             SqlStr += "WHERE "
             SqlStr += " SIRSK_BNR_KBN = '" & Replace(PI_Kbn, "'", "''") & "' AND "    'キー項目
             SqlStr += " SIRSK_BNR_CD = '" & Replace(PI_Cd, "'", "''") & "' AND "    'キー項目
-            SqlStr += " KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "       'キー項目
+            SqlStr += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "       'キー項目
 
             'SQL文の実行
             DataSet = New DataSet
             com01ret = Database.ExecuteAdapter(SqlStr, DataSet, "")
 
             'ロック失敗
-            If com01ret = CommonDefs.Com01Err.LockErr Then
+            If com01ret = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_Kbn & "]、仕入先分類コード[" & PI_Cd & "])"
                 Exit Try
 
                 '他で削除されている場合
-            ElseIf com01ret = CommonDefs.Com01Err.Inv Then
+            ElseIf com01ret = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "他の端末または他の処理により削除されています。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先分類マスタ　仕入先分類区分[" & PI_Kbn & "]、仕入先分類コード[" & PI_Cd & "])"
                 ' A missing row here means it was deleted after being read; -150 lets callers tell
@@ -744,7 +744,7 @@ Public Class CLS_M41_SirskBnr
                 Exit Try
 
                 'その他の場合は、正常
-            ElseIf com01ret = CommonDefs.Com01Err.Ok Then
+            ElseIf com01ret = Com01Def.Com01Err.Ok Then
 
                 '更新前のデータかチェック
                 If PI_OldCnter <> -1 Then
@@ -805,7 +805,7 @@ Public Class CLS_M41_SirskBnr
     Public Function FncDeleteCheck(ByVal PI_DelKbn As String, ByVal PI_DelCd As String, ByRef PO_ErrMsg As String) As Integer
         Dim vDSet As DataSet = Nothing      '作成するデータセット
         Dim SqlStr As String                 '作成するSQL文
-        Dim Rtn As CommonDefs.Com01Err
+        Dim Rtn As Com01Def.Com01Err
         Dim TableName As String
         Dim ColumnName As String
         Dim ErrTblNm As String
@@ -850,17 +850,17 @@ Public Class CLS_M41_SirskBnr
             ' SIRSK_BNR_CD5 of M42_SIRSK, e.g. class "3" with code "A01" looks for SIRSK_BNR_CD3 =
             ' 'A01' within the current company.
             SqlStr = "SELECT " & ColumnName & " FROM " & TableName & " WHERE " & ColumnName & " = '" & Replace(PI_DelCd, "'", "''") & "' "
-            SqlStr += " AND KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            SqlStr += " AND KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             'SQL文の実行
             vDSet = New DataSet
             Rtn = Database.ExecuteAdapter(SqlStr, vDSet, "")
 
             '使われている場合
-            If Rtn = CommonDefs.Com01Err.Ok Then
+            If Rtn = Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "この仕入先分類は" & ErrTblNm & "で使用されているため削除できません(仕入先分類区分[" & PI_DelKbn & "]、仕入先分類コード[" & PI_DelCd & "])"
                 '使われていない場合
-            ElseIf Rtn = CommonDefs.Com01Err.Inv Then
+            ElseIf Rtn = Com01Def.Com01Err.Inv Then
                 vDSet.Dispose()
 
                 FncDeleteCheck = 0

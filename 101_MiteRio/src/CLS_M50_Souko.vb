@@ -3,7 +3,7 @@ Public Class CLS_M50_Souko
 
     Const C_CLASS_NAME = "CLS_M50_Souko"
 
-    Public Connector As DatabaseAccess
+    Public Connector As Com01
 
     Public m_Joken As gtypSearch
 
@@ -12,7 +12,7 @@ Public Class CLS_M50_Souko
     ''' </summary>
     ''' <param name="PI_Com01">サーバー環境クラス</param>
     ''' <remarks>PI_Com01がNothingの場合、 Exception</remarks>
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         ' A Nothing connector is rejected at construction so later methods can call Connector
         ' without checking it.
         If PI_Com01 Is Nothing Then
@@ -37,7 +37,7 @@ Public Class CLS_M50_Souko
     Public Function GetSouko(ByRef PO_DataList As List(Of gtypSouko), ByRef PO_ErrMsg As String) As Integer
 
         Dim wRec As New gtypSouko
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
         Dim wDs As DataSet = Nothing
 
@@ -75,7 +75,7 @@ Public Class CLS_M50_Souko
             If wResult < 0 Then  'DBエラーがある場合
                 PO_ErrMsg = "倉庫マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf wResult = CommonDefs.Com01Err.Inv Then   '該当データなしの場合(結果行数=0)
+            ElseIf wResult = Com01Def.Com01Err.Inv Then   '該当データなしの場合(結果行数=0)
                 GetSouko = 15
                 wDs.Dispose()
                 wDs = Nothing
@@ -185,7 +185,7 @@ Public Class CLS_M50_Souko
                              , ByRef PO_ErrMsg As String) As Integer
 
 
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
 
         GetSouko = -255
@@ -217,7 +217,7 @@ Public Class CLS_M50_Souko
             If wResult < 0 Then  'DBエラーがある場合
                 PO_ErrMsg = "倉庫マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf wResult = CommonDefs.Com01Err.Inv Then   '該当データなしの場合(結果行数=0)
+            ElseIf wResult = Com01Def.Com01Err.Inv Then   '該当データなしの場合(結果行数=0)
                 GetSouko = 15
                 Exit Try
             End If
@@ -277,75 +277,75 @@ Public Class CLS_M50_Souko
             wSql = wSql & "WHERE "
             ' ↓倉庫コード
             If .FromCode <> "" Then
-                wSql = wSql & " SO.SOUKO_CD >= '" & SqlFormatter.Com06_ForSql(.FromCode, False) & "' AND "
+                wSql = wSql & " SO.SOUKO_CD >= '" & Com06.Com06_ForSql(.FromCode, False) & "' AND "
             End If
 
             If .ToCode <> "" Then
-                wSql = wSql & " SO.SOUKO_CD <= '" & SqlFormatter.Com06_ForSql(.ToCode, False) & "' AND "
+                wSql = wSql & " SO.SOUKO_CD <= '" & Com06.Com06_ForSql(.ToCode, False) & "' AND "
             End If
 
             If .Cd_Not <> "" Then
-                wSql = wSql & " SO.SOUKO_CD <> '" & SqlFormatter.Com06_ForSql(.Cd_Not, False) & "' AND "
+                wSql = wSql & " SO.SOUKO_CD <> '" & Com06.Com06_ForSql(.Cd_Not, False) & "' AND "
             End If
 
             If .Cd_Like <> "" Then
-                wSql = wSql & " SO.SOUKO_CD LIKE '%" & SqlFormatter.Com06_ForSql(.Cd_Like, False) & "%' AND "
+                wSql = wSql & " SO.SOUKO_CD LIKE '%" & Com06.Com06_ForSql(.Cd_Like, False) & "%' AND "
             End If
 
             ' ↓倉庫名
             If .Nm_Like <> "" Then
-                wSql = wSql & " (SO.SOUKO_NM LIKE '%" & SqlFormatter.Com06_ForSql(.Nm_Like, False) & "%') AND "
+                wSql = wSql & " (SO.SOUKO_NM LIKE '%" & Com06.Com06_ForSql(.Nm_Like, False) & "%') AND "
             End If
 
             ' ↓倉庫カナ
             If .Km_Like <> "" Then
-                wSql = wSql & " SO.SOUKO_KM LIKE '%" & SqlFormatter.Com06_ForSql(.Km_Like, False) & "%' AND "
+                wSql = wSql & " SO.SOUKO_KM LIKE '%" & Com06.Com06_ForSql(.Km_Like, False) & "%' AND "
             End If
 
             ' ↓倉庫略名
             If .Rm_Like <> "" Then
-                wSql = wSql & " SO.SOUKO_RM LIKE '%" & SqlFormatter.Com06_ForSql(.Rm_Like, False) & "%' AND "
+                wSql = wSql & " SO.SOUKO_RM LIKE '%" & Com06.Com06_ForSql(.Rm_Like, False) & "%' AND "
             End If
 
             ' ↓郵便番号
             If .PostNo <> "" Then
-                wSql = wSql & " SO.POST_NO = '" & SqlFormatter.Com06_ForSql(.PostNo, False) & "' AND "
+                wSql = wSql & " SO.POST_NO = '" & Com06.Com06_ForSql(.PostNo, False) & "' AND "
             End If
 
             ' ↓住所1,2
             If .Adr_Like <> "" Then
-                wSql = wSql & " (SO.ADR1 LIKE '%" & SqlFormatter.Com06_ForSql(.Adr_Like, False) & "%'" & _
-                            " OR SO.ADR2 LIKE '%" & SqlFormatter.Com06_ForSql(.Adr_Like, False) & "%') AND "
+                wSql = wSql & " (SO.ADR1 LIKE '%" & Com06.Com06_ForSql(.Adr_Like, False) & "%'" & _
+                            " OR SO.ADR2 LIKE '%" & Com06.Com06_ForSql(.Adr_Like, False) & "%') AND "
             End If
 
             ' ↓電話番号
             If .Phone <> "" Then
-                wSql = wSql & " SO.TELNO = '" & SqlFormatter.Com06_ForSql(.Phone, False) & "' AND "
+                wSql = wSql & " SO.TELNO = '" & Com06.Com06_ForSql(.Phone, False) & "' AND "
             End If
 
             ' ↓FAX番号
             If .Fax <> "" Then
-                wSql = wSql & " SO.FAXNO = '" & SqlFormatter.Com06_ForSql(.Fax, False) & "' AND "
+                wSql = wSql & " SO.FAXNO = '" & Com06.Com06_ForSql(.Fax, False) & "' AND "
             End If
 
             ' ↓E-mail
             If .Mail <> "" Then
-                wSql = wSql & " SO.MAIL = '" & SqlFormatter.Com06_ForSql(.Mail, False) & "' AND "
+                wSql = wSql & " SO.MAIL = '" & Com06.Com06_ForSql(.Mail, False) & "' AND "
             End If
 
             ' ↓倉庫部門コード
             If .SoukoBnrCd <> "" Then
-                wSql = wSql & " SO.SOUKO_BNR_CD = '" & SqlFormatter.Com06_ForSql(.SoukoBnrCd, False) & "' AND "
+                wSql = wSql & " SO.SOUKO_BNR_CD = '" & Com06.Com06_ForSql(.SoukoBnrCd, False) & "' AND "
             End If
 
             ' ↓事業所コード
             If .BusinessCode <> "" Then
-                wSql = wSql & " SO.JIGYOU_CD = '" & SqlFormatter.Com06_ForSql(.BusinessCode, False) & "' AND "
+                wSql = wSql & " SO.JIGYOU_CD = '" & Com06.Com06_ForSql(.BusinessCode, False) & "' AND "
             End If
 
             ' ↓営業担当者コード
             If .SalesStaffCode <> "" Then
-                wSql = wSql & " SO.EIG_TNT_CD = '" & SqlFormatter.Com06_ForSql(.SalesStaffCode, False) & "' AND "
+                wSql = wSql & " SO.EIG_TNT_CD = '" & Com06.Com06_ForSql(.SalesStaffCode, False) & "' AND "
             End If
 
             ' ↓種別
@@ -360,25 +360,25 @@ Public Class CLS_M50_Souko
 
             ' ↓登録日
             If .TrkDate1 <> "" Then
-                wSql = wSql & " SO.TRK_YMD >= '" & SqlFormatter.Com06_ForSql(.TrkDate1, False) & "' AND "
+                wSql = wSql & " SO.TRK_YMD >= '" & Com06.Com06_ForSql(.TrkDate1, False) & "' AND "
             End If
 
             If .TrkDate2 <> "" Then
-                wSql = wSql & " SO.TRK_YMD <= '" & SqlFormatter.Com06_ForSql(.TrkDate2, False) & "' AND "
+                wSql = wSql & " SO.TRK_YMD <= '" & Com06.Com06_ForSql(.TrkDate2, False) & "' AND "
             End If
 
             ' ↓更新日
             If .MntDate1 <> "" Then
-                wSql = wSql & " SO.MNT_YMD >= '" & SqlFormatter.Com06_ForSql(.MntDate1, False) & "' AND "
+                wSql = wSql & " SO.MNT_YMD >= '" & Com06.Com06_ForSql(.MntDate1, False) & "' AND "
             End If
 
             If .MntDate2 <> "" Then
-                wSql = wSql & " SO.MNT_YMD <= '" & SqlFormatter.Com06_ForSql(.MntDate2, False) & "' AND "
+                wSql = wSql & " SO.MNT_YMD <= '" & Com06.Com06_ForSql(.MntDate2, False) & "' AND "
             End If
 
             ' ↓入力者
             If .Inpman <> "" Then
-                wSql = wSql & " SO.INPMAN = '" & SqlFormatter.Com06_ForSql(.Inpman, False) & "' AND "
+                wSql = wSql & " SO.INPMAN = '" & Com06.Com06_ForSql(.Inpman, False) & "' AND "
             End If
 
             ' ↓カウンタ
@@ -389,7 +389,7 @@ Public Class CLS_M50_Souko
             ' Every condition above ends with "AND ", and this company clause always closes
             ' the chain, so the WHERE text is complete even when no search field is set. New
             ' conditions must follow the same pattern and be added before this line.
-            wSql = wSql & " SO.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            wSql = wSql & " SO.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             'ソート順
             Select Case .Junjo
@@ -425,7 +425,7 @@ Public Class CLS_M50_Souko
                              , ByRef PO_ErrMsg As String _
                              , Optional ByRef PI_SiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.All) As Integer
 
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
         Dim wDs As DataSet = Nothing
 
@@ -463,7 +463,7 @@ Public Class CLS_M50_Souko
             If wResult < 0 Then  'DBエラーがある場合
                 PO_ErrMsg = "倉庫マスタの読み込みに失敗しました。"
                 Exit Try
-            ElseIf wResult = CommonDefs.Com01Err.Inv Then   '該当データなしの場合(結果行数=0)
+            ElseIf wResult = Com01Def.Com01Err.Inv Then   '該当データなしの場合(結果行数=0)
                 GetOneSouko = 15
                 wDs.Dispose()
                 wDs = Nothing
@@ -515,7 +515,7 @@ Public Class CLS_M50_Souko
                             ) As Integer
 
         Dim wCommitted As Boolean = False
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
 
         FncInsert = -255
@@ -573,44 +573,44 @@ Public Class CLS_M50_Souko
 
             wSql = wSql & ") VALUES ("
 
-            wSql = wSql & "'" & AppGlobals.gstrKaiCd & "', "
-            wSql = wSql & "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Code, False) & "', "
+            wSql = wSql & "'" & FK01.gstrKaiCd & "', "
+            wSql = wSql & "'" & Com06.Com06_ForSql(PI_AddStruct.Code, False) & "', "
             ' The N prefix makes these Unicode literals, so Japanese names and addresses are
             ' not converted to the database code page. Code columns use plain literals.
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.KanaName, False) & "', "
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Name, False) & "', "
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Remarks, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.KanaName, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.Name, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.Remarks, False) & "', "
 
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.POST_NO, False) & "', "
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Address1, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.POST_NO, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.Address1, False) & "', "
 
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Address2, False) & "', "
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.TELNO, False) & "', "
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Fax, False) & "', "
-            wSql = wSql & "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.MAIL, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.Address2, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.TELNO, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.Fax, False) & "', "
+            wSql = wSql & "N'" & Com06.Com06_ForSql(PI_AddStruct.MAIL, False) & "', "
 
-            wSql = wSql & "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.SOUKO_BNR_CD, False) & "', "
-            wSql = wSql & "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.BusinessCode, False) & "', "
-            wSql = wSql & "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.SalesStaffCode, False) & "', "
+            wSql = wSql & "'" & Com06.Com06_ForSql(PI_AddStruct.SOUKO_BNR_CD, False) & "', "
+            wSql = wSql & "'" & Com06.Com06_ForSql(PI_AddStruct.BusinessCode, False) & "', "
+            wSql = wSql & "'" & Com06.Com06_ForSql(PI_AddStruct.SalesStaffCode, False) & "', "
 
             wSql = wSql & CInt(PI_AddStruct.SOUKO_KBN) & ", "
             wSql = wSql & CInt(PI_AddStruct.InUseFlag) & ", "
 
             ' 新規のときはサーバー時間を入れる
             If PI_AddStruct.RegisteredDate <> "" Then
-                wSql = wSql & "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "
+                wSql = wSql & "'" & Com06.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "
             Else
-                wSql = wSql & " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                wSql = wSql & " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
             ' 新規のときはサーバー時間を入れる
             If PI_AddStruct.ModifiedDate <> "" Then
-                wSql = wSql & "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.ModifiedDate, False) & "', "
+                wSql = wSql & "'" & Com06.Com06_ForSql(PI_AddStruct.ModifiedDate, False) & "', "
             Else
-                wSql = wSql & " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                wSql = wSql & " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
-            wSql = wSql & "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "
+            wSql = wSql & "'" & Com06.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "
             ' A new record starts with CNTER 0. FncUpdate raises it by one on each save.
             wSql = wSql & "0 "
 
@@ -623,21 +623,21 @@ Public Class CLS_M50_Souko
             wResult = Connector.RunSql(wSql, 0)
 
             'エラーチェック
-            If wResult = CommonDefs.Com01Err.PrKeyErr Then
+            If wResult = Com01Def.Com01Err.PrKeyErr Then
                 ' 主キーかぶり
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_AddStruct.Code & "])"
                 FncInsert = -100
                 Exit Try
 
-            ElseIf wResult = CommonDefs.Com01Err.LockErr Then
+            ElseIf wResult = Com01Def.Com01Err.LockErr Then
                 ' EXCLUSIVE
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_AddStruct.Code & "])"
                 FncInsert = -115
                 Exit Try
 
-            ElseIf wResult <> CommonDefs.Com01Err.Ok Then
+            ElseIf wResult <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫マスタの追加に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_AddStruct.Code & "])"
                 Exit Try
@@ -688,7 +688,7 @@ Public Class CLS_M50_Souko
                                 ) As Integer
 
         Dim wCommitted As Boolean = False
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
         Dim wRtn As Integer
         Dim wUpdCnt As Integer
@@ -728,22 +728,22 @@ Public Class CLS_M50_Souko
             wSql = ""
             wSql = "UPDATE M50_SOUKO SET "
 
-            wSql = wSql & " SOUKO_KM = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.KanaName, False) & "', "
-            wSql = wSql & " SOUKO_NM = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Name, False) & "', "
-            wSql = wSql & " SOUKO_RM = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Remarks, False) & "', "
+            wSql = wSql & " SOUKO_KM = N'" & Com06.Com06_ForSql(PI_UpdStruct.KanaName, False) & "', "
+            wSql = wSql & " SOUKO_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Name, False) & "', "
+            wSql = wSql & " SOUKO_RM = N'" & Com06.Com06_ForSql(PI_UpdStruct.Remarks, False) & "', "
 
-            wSql = wSql & " POST_NO = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.POST_NO, False) & "', "
-            wSql = wSql & " ADR1 = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Address1, False) & "', "
+            wSql = wSql & " POST_NO = N'" & Com06.Com06_ForSql(PI_UpdStruct.POST_NO, False) & "', "
+            wSql = wSql & " ADR1 = N'" & Com06.Com06_ForSql(PI_UpdStruct.Address1, False) & "', "
 
-            wSql = wSql & " ADR2 = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Address2, False) & "', "
-            wSql = wSql & " TELNO = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.TELNO, False) & "', "
+            wSql = wSql & " ADR2 = N'" & Com06.Com06_ForSql(PI_UpdStruct.Address2, False) & "', "
+            wSql = wSql & " TELNO = N'" & Com06.Com06_ForSql(PI_UpdStruct.TELNO, False) & "', "
 
-            wSql = wSql & " FAXNO = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Fax, False) & "', "
-            wSql = wSql & " MAIL = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.MAIL, False) & "', "
+            wSql = wSql & " FAXNO = N'" & Com06.Com06_ForSql(PI_UpdStruct.Fax, False) & "', "
+            wSql = wSql & " MAIL = N'" & Com06.Com06_ForSql(PI_UpdStruct.MAIL, False) & "', "
 
-            wSql = wSql & " SOUKO_BNR_CD = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.SOUKO_BNR_CD, False) & "', "
-            wSql = wSql & " JIGYOU_CD = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.BusinessCode, False) & "', "
-            wSql = wSql & " EIG_TNT_CD = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.SalesStaffCode, False) & "', "
+            wSql = wSql & " SOUKO_BNR_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.SOUKO_BNR_CD, False) & "', "
+            wSql = wSql & " JIGYOU_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.BusinessCode, False) & "', "
+            wSql = wSql & " EIG_TNT_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.SalesStaffCode, False) & "', "
 
             wSql = wSql & " SOUKO_KBN = " & CInt(PI_UpdStruct.SOUKO_KBN) & ", "
             wSql = wSql & " SIYO_KBN = " & CInt(PI_UpdStruct.InUseFlag) & ", "
@@ -751,23 +751,23 @@ Public Class CLS_M50_Souko
 
             ' 新規のときはサーバー時間を入れる
             If PI_UpdStruct.ModifiedDate <> "" Then
-                wSql = wSql & " MNT_YMD = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.ModifiedDate, False) & "', "
+                wSql = wSql & " MNT_YMD = '" & Com06.Com06_ForSql(PI_UpdStruct.ModifiedDate, False) & "', "
             Else
-                wSql = wSql & " MNT_YMD = '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                wSql = wSql & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
-            wSql = wSql & " INPMAN = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "
+            wSql = wSql & " INPMAN = '" & Com06.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "
             ' CNTER is incremented on the server as part of the same UPDATE, so the next
             ' reader sees the new value. FncLockMyRec compares against it, which is how
             ' concurrent edits are detected.
             wSql = wSql & " CNTER = (CNTER + 1) "
 
             wSql = wSql & "WHERE "
-            wSql = wSql & " SOUKO_CD = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
+            wSql = wSql & " SOUKO_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
             ' The company code limits the update to the current company's row. Without it, the
             ' same SOUKO_CD in other companies would also be updated and wUpdCnt would exceed
             ' 1.
-            wSql = wSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            wSql = wSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             '==========================================================================
             '==    UPDATE発行
@@ -775,13 +775,13 @@ Public Class CLS_M50_Souko
             wResult = Connector.RunSql(wSql, wUpdCnt)
 
             'エラーチェック
-            If wResult = CommonDefs.Com01Err.LockErr Then
+            If wResult = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_UpdStruct.Code & "])"
                 FncUpdate = -115
                 Exit Try
 
-            ElseIf wResult <> CommonDefs.Com01Err.Ok Then
+            ElseIf wResult <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_UpdStruct.Code & "])"
                 Exit Try
@@ -835,7 +835,7 @@ Public Class CLS_M50_Souko
                                 ) As Integer
 
         Dim wCommitted As Boolean = False
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
         Dim wRtn As Integer
 
@@ -892,10 +892,10 @@ Public Class CLS_M50_Souko
             wSql = "DELETE FROM M50_SOUKO "
 
             wSql = wSql & "WHERE "
-            wSql = wSql & " SOUKO_CD = '" & SqlFormatter.Com06_ForSql(PI_Cd, False) & "' AND "
+            wSql = wSql & " SOUKO_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
             ' Both the code and the company restrict the delete, so warehouses with the same
             ' code under another company are untouched.
-            wSql = wSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            wSql = wSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             '==========================================================================
             '==    DELETE発行
@@ -903,14 +903,14 @@ Public Class CLS_M50_Souko
             wResult = Connector.RunSql(wSql, 0)
 
             'エラーチェック
-            If wResult = CommonDefs.Com01Err.LockErr Then
+            If wResult = Com01Def.Com01Err.LockErr Then
                 ' EXCLUSIVE
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 FncDelete = -115
                 Exit Try
 
-            ElseIf wResult <> CommonDefs.Com01Err.Ok Then
+            ElseIf wResult <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "倉庫マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 Exit Try
@@ -966,7 +966,7 @@ Public Class CLS_M50_Souko
                                  , Optional ByVal PI_OldCnter As Integer = -1 _
                                  ) As Integer
 
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
         Dim wDs As DataSet = Nothing
 
@@ -984,24 +984,24 @@ Public Class CLS_M50_Souko
             wSql = "SELECT CNTER FROM M50_SOUKO WITH (UPDLOCK) "
 
             wSql = wSql & "WHERE "
-            wSql = wSql & " SOUKO_CD = '" & SqlFormatter.Com06_ForSql(PI_Cd, False) & "' AND "
-            wSql = wSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            wSql = wSql & " SOUKO_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
+            wSql = wSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
 
             wDs = New DataSet
             wResult = Connector.ExecuteAdapter(wSql, wDs, "")
 
             'エラーチェック
-            If wResult = CommonDefs.Com01Err.LockErr Then
+            If wResult = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 Exit Try
-            ElseIf wResult = CommonDefs.Com01Err.Inv Then
+            ElseIf wResult = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "他の端末または他の処理により削除されています。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 FncLockMyRec = -150
                 Exit Try
-            ElseIf wResult <> CommonDefs.Com01Err.Ok Then
+            ElseIf wResult <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "ロックに失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(倉庫マスタ　倉庫コード[" & PI_Cd & "])"
                 Exit Try
@@ -1054,7 +1054,7 @@ Public Class CLS_M50_Souko
                                     , ByRef PO_ErrMsg As String _
                                     ) As Integer
 
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
         Dim wDs As DataSet = Nothing
         Dim wChkStruct As typDelCheck
@@ -1131,19 +1131,19 @@ Public Class CLS_M50_Souko
 
                 wSql = ""
                 wSql = "SELECT " & wChk(ii).ColNm & " FROM " & wChk(ii).TableName & " WHERE "
-                wSql = wSql & wChk(ii).ColNm & " = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' "
+                wSql = wSql & wChk(ii).ColNm & " = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' "
                 ' Usage is checked within the current company only.
-                wSql = wSql & " AND KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                wSql = wSql & " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                 wDs = New DataSet
                 wResult = Connector.ExecuteAdapter(wSql, wDs, "")
 
                 'エラーチェック
-                If wResult = CommonDefs.Com01Err.Ok Then
+                If wResult = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この倉庫は使用されているため削除できません(" & wChk(ii).TableDisplayName & "　倉庫コード[" & PI_DelCd & "])"
                     Exit Try
 
-                ElseIf wResult <> CommonDefs.Com01Err.Inv Then
+                ElseIf wResult <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "使用チェックに失敗しました(" & wChk(ii).TableDisplayName & "　倉庫コード[" & PI_DelCd & "])"
                     Exit Try
                 End If
@@ -1175,7 +1175,7 @@ Public Class CLS_M50_Souko
                                     , ByRef PO_ErrMsg As String _
                                     ) As Integer
 
-        Dim wResult As CommonDefs.Com01Err
+        Dim wResult As Com01Def.Com01Err
         Dim wSql As String
         Dim wDs As DataSet = Nothing
         Dim wChkStruct As typDelCheck
@@ -1204,8 +1204,8 @@ Public Class CLS_M50_Souko
                 ' TableName and ColNm are placed in the SQL text as identifiers, not as quoted
                 ' values. Here they only come from the literals set above.
                 wSql = "SELECT " & wChk(ii).ColNm & " FROM " & wChk(ii).TableName & " WITH (UPDLOCK) WHERE "
-                wSql = wSql & " " & wChk(ii).ColNm & " = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' AND "
-                wSql = wSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                wSql = wSql & " " & wChk(ii).ColNm & " = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' AND "
+                wSql = wSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                 ' The previous iteration's DataSet is disposed before a new one is created.
                 ' The Finally block disposes the last one.
@@ -1217,13 +1217,13 @@ Public Class CLS_M50_Souko
 
                 ' Rows are first read with UPDLOCK and deleted only when some exist. Inv means
                 ' there is nothing to delete for this table, and the loop continues.
-                If wResult = CommonDefs.Com01Err.Ok Then
+                If wResult = Com01Def.Com01Err.Ok Then
                     ' データが取得された場合は削除
 
                     wSql = ""
                     wSql = "DELETE FROM " & wChk(ii).TableName & " WHERE "
-                    wSql = wSql & " " & wChk(ii).ColNm & " = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' AND "
-                    wSql = wSql & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                    wSql = wSql & " " & wChk(ii).ColNm & " = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' AND "
+                    wSql = wSql & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                     wResult = Connector.RunSql(wSql, 0)
 
@@ -1234,7 +1234,7 @@ Public Class CLS_M50_Souko
                         Exit Try
                     End If
 
-                ElseIf wResult <> CommonDefs.Com01Err.Inv Then
+                ElseIf wResult <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = wChk(ii).TableDisplayName & "からの削除に失敗しました" & _
                                 "(倉庫コード[" & PI_DelCd & "])"
                     Exit Try
@@ -1290,8 +1290,8 @@ Public Class CLS_M50_Souko
         Dim SalesStaffCode As String    '営業担当者コード
         Dim SalesStaffRemarks As String '営業担当者名
 
-        Dim SOUKO_KBN As Definitions.genmSoukoKbn    '倉庫区分
-        Dim InUseFlag As Definitions.genmSiyoKbn     '使用区分
+        Dim SOUKO_KBN As FKDef.genmSoukoKbn    '倉庫区分
+        Dim InUseFlag As FKDef.genmSiyoKbn     '使用区分
 
         Dim RegisteredDate As String    '登録日付
         Dim ModifiedDate As String      '更新日付
@@ -1323,8 +1323,8 @@ Public Class CLS_M50_Souko
             SalesStaffRemarks = ""
 
             ' New structures default to an in-house warehouse that is in use.
-            SOUKO_KBN = Definitions.genmSoukoKbn.Jisya
-            InUseFlag = Definitions.genmSiyoKbn.SiyoOn
+            SOUKO_KBN = FKDef.genmSoukoKbn.Jisya
+            InUseFlag = FKDef.genmSiyoKbn.SiyoOn
 
             RegisteredDate = ""
             ModifiedDate = ""

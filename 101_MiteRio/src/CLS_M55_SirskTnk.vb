@@ -5,7 +5,7 @@ Public Class CLS_M55_SirskTnk
 
     Private Const C_CLASS_NAME As String = "CLS_M55_001"
 
-    Public Database As DatabaseAccess
+    Public Database As Com01
     ''' <summary>
     ''' Search conditions read by FncMakeSqlRead and SetToStruct. This is a Structure, so set its
     ''' members directly, and call Initialize first so that GTankaFl becomes "P" and UseKakeRate
@@ -14,14 +14,14 @@ Public Class CLS_M55_SirskTnk
     Public m_Joken As CLS_M55_SirskTnk.gtypSearch
     '▼計量計算レートリリース_2016/02/10
     Public m_sirTKA_KAKE_RATE As Integer
-    Public m_sirTKA_SYURUI As Definitions.genmSirskTkaSyurui
-    Public RoundingMode As Definitions.genmKngHsuFl
+    Public m_sirTKA_SYURUI As FKDef.genmSirskTkaSyurui
+    Public RoundingMode As FKDef.genmKngHsuFl
 
     ''' <summary>
     ''' A missing DatabaseAccess is rejected here, so the other methods can use Database without
     ''' checking it.
     ''' </summary>
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then
             Throw New Exception("CLS_M55_001初期化エラー  PI_Com01がNothingです")
         Else
@@ -32,7 +32,7 @@ Public Class CLS_M55_SirskTnk
 
     Public Function GetSirskTnk(ByRef PO_DataList As List(Of CLS_M55_SirskTnk.gtypSirskTnk), ByRef PO_ErrMsg As String) As Integer
         Dim RtnInt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim SQLstr As String
 
         Dim ClsRS As DataSet = Nothing
@@ -64,7 +64,7 @@ Public Class CLS_M55_SirskTnk
             End If
 
             '入力した仕入先コードで検索されず...
-            If ComErr = CommonDefs.Com01Err.Inv Then
+            If ComErr = Com01Def.Com01Err.Inv Then
                 ' 15 means nothing matched. It is not an error, and PO_ErrMsg stays empty.
                 RtnInt = 15
                 ClsRS.Dispose()
@@ -149,15 +149,15 @@ Public Class CLS_M55_SirskTnk
 
             '▼計量計算レートリリース_2016/02/10
             Select Case (m_sirTKA_SYURUI)
-                Case Definitions.genmSirskTkaSyurui.HyojunUri                       '標準売上で適用する
+                Case FKDef.genmSirskTkaSyurui.HyojunUri                       '標準売上で適用する
                     PO_Struct.HANB_TNK_NUKI = CDec(.Item("HURI_TNK_NUKI")) * KakeRate / 100
                     PO_Struct.HANB_TNK_KOMI = CDec(.Item("HURI_TNK_KOMI")) * KakeRate / 100
 
-                Case Definitions.genmSirskTkaSyurui.HyojunSir                       '標準仕入で適用する
+                Case FKDef.genmSirskTkaSyurui.HyojunSir                       '標準仕入で適用する
                     PO_Struct.HANB_TNK_NUKI = CDec(.Item("HSIR_TNK_NUKI")) * KakeRate / 100
                     PO_Struct.HANB_TNK_KOMI = CDec(.Item("HSIR_TNK_KOMI")) * KakeRate / 100
 
-                Case Definitions.genmSirskTkaSyurui.HyojunGenka                     '標準原価
+                Case FKDef.genmSirskTkaSyurui.HyojunGenka                     '標準原価
                     PO_Struct.HANB_TNK_NUKI = CDec(.Item("HGEN_TNK_NUKI")) * KakeRate / 100
                     ' The standard cost case reads only a tax-exclusive column, so the
                     ' tax-inclusive selling price is 0.
@@ -190,13 +190,13 @@ Public Class CLS_M55_SirskTnk
         ' Rounding comes after the markup, so the rate is applied to the unrounded master price.
         ' Only the four derived prices are rounded; SIR_TNK_NUKI and SIR_TNK_KOMI keep their
         ' stored precision.
-        Keta = AppGlobals.gKetaTANKA_SYOSU_DISP
+        Keta = FK01.gKetaTANKA_SYOSU_DISP
 
         '表示単価小数点以下桁数
-        PO_Struct.HSIR_TNK_NUKI = AppGlobals.FK01_RoundDecimal(PO_Struct.HSIR_TNK_NUKI, Keta, RoundingMode)
-        PO_Struct.HSIR_TNK_KOMI = AppGlobals.FK01_RoundDecimal(PO_Struct.HSIR_TNK_KOMI, Keta, RoundingMode)
-        PO_Struct.HANB_TNK_NUKI = AppGlobals.FK01_RoundDecimal(PO_Struct.HANB_TNK_NUKI, Keta, RoundingMode)
-        PO_Struct.HANB_TNK_KOMI = AppGlobals.FK01_RoundDecimal(PO_Struct.HANB_TNK_KOMI, Keta, RoundingMode)
+        PO_Struct.HSIR_TNK_NUKI = FK01.FK01_RoundDecimal(PO_Struct.HSIR_TNK_NUKI, Keta, RoundingMode)
+        PO_Struct.HSIR_TNK_KOMI = FK01.FK01_RoundDecimal(PO_Struct.HSIR_TNK_KOMI, Keta, RoundingMode)
+        PO_Struct.HANB_TNK_NUKI = FK01.FK01_RoundDecimal(PO_Struct.HANB_TNK_NUKI, Keta, RoundingMode)
+        PO_Struct.HANB_TNK_KOMI = FK01.FK01_RoundDecimal(PO_Struct.HANB_TNK_KOMI, Keta, RoundingMode)
 
 
     End Sub
@@ -206,7 +206,7 @@ Public Class CLS_M55_SirskTnk
     ''' </summary>
     Public Function GetSirskTnk(ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
         Dim RtnInt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim SQLstr As String
 
         RtnInt = -255
@@ -230,7 +230,7 @@ Public Class CLS_M55_SirskTnk
             End If
 
             '入力した仕入先コードで検索されず...
-            If ComErr = CommonDefs.Com01Err.Inv Then
+            If ComErr = Com01Def.Com01Err.Inv Then
                 RtnInt = 15
                 Exit Try
             End If
@@ -337,7 +337,7 @@ Public Class CLS_M55_SirskTnk
                 End If
                 SQLstr = SQLstr & " M.TANKA_FL = '" & FncEscSql(.GTankaFl) & "' AND "
                 ' This term has no trailing AND and closes the chain, so it must stay last.
-                SQLstr = SQLstr & " M.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                SQLstr = SQLstr & " M.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
                 SQLstr = SQLstr & "ORDER BY M.SIRSK_CD ASC, "
                 ' Junjo must be 0 to 3, because only these cases complete the ORDER BY list after
@@ -416,7 +416,7 @@ Public Class CLS_M55_SirskTnk
             ' The supplier is joined on the literal code, so products without a price still show
             ' that supplier's name and currency.
             SQLstr &= " SK.SIRSK_CD = '" & FncEscSql(m_Joken.SirskCd) & "' AND "
-            SQLstr &= " SK.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "'"
+            SQLstr &= " SK.KAISYA_CD = '" & FK01.gstrKaiCd & "'"
             SQLstr &= " LEFT JOIN M51_HIN_BNR AS HNB ON "
             SQLstr &= " HNB.HIN_BNR_KBN = '1' AND "
             SQLstr &= " HNB.HIN_BNR_CD = HN.HIN_BNR_CD1 AND "
@@ -438,7 +438,7 @@ Public Class CLS_M55_SirskTnk
             SQLstr &= "WHERE"
             SQLstr &= " THM.SIRSK_CD = '" & FncEscSql(m_Joken.SirskCd) & "' AND "
             SQLstr &= " THM.TANKA_FL = '" & FncEscSql(m_Joken.GTankaFl) & "' AND "
-            SQLstr &= " THM.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            SQLstr &= " THM.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             SQLstr &= " ) AND "
             With m_Joken
                 If .HinCd1 <> "" Then
@@ -448,7 +448,7 @@ Public Class CLS_M55_SirskTnk
                     SQLstr &= " HN.HIN_CD <= '" & FncEscSql(.HinCd2) & "' AND "
                 End If
 
-                SQLstr &= " HN.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                SQLstr &= " HN.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             End With
 
             SQLstr &= ")"
@@ -524,7 +524,7 @@ Public Class CLS_M55_SirskTnk
                     SQLstr &= " M.HIN_CD <= '" & FncEscSql(.HinCd2) & "' AND "
                 End If
                 SQLstr &= " M.TANKA_FL = '" & FncEscSql(.GTankaFl) & "' AND "
-                SQLstr &= " M.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                SQLstr &= " M.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             End With
 
@@ -565,7 +565,7 @@ Public Class CLS_M55_SirskTnk
         '           15         該当データなし
 
         Dim RtnInt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim SQLstr As String
 
         Dim ClsRS As DataSet = Nothing
@@ -602,7 +602,7 @@ Public Class CLS_M55_SirskTnk
             End If
 
             '入力した仕入先コードで検索されず...
-            If ComErr = CommonDefs.Com01Err.Inv Then
+            If ComErr = Com01Def.Com01Err.Inv Then
                 RtnInt = 15
                 ClsRS.Dispose()
                 ClsRS = Nothing
@@ -646,7 +646,7 @@ Public Class CLS_M55_SirskTnk
         '           -115       他でロック中
 
         Dim RtnInt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim Committed As Boolean = False
         Dim SQLstr As String
         Dim RecCnt As Integer
@@ -669,15 +669,15 @@ Public Class CLS_M55_SirskTnk
             SQLstr = SQLstr & " INPMAN "
             SQLstr = SQLstr & ") VALUES ("
 
-            SQLstr = SQLstr & "'" & AppGlobals.gstrKaiCd & "', "
+            SQLstr = SQLstr & "'" & FK01.gstrKaiCd & "', "
             SQLstr = SQLstr & "'" & FncEscSql(PI_AddStruct.SIRSK_CD) & "', "
             SQLstr = SQLstr & "'" & FncEscSql(PI_AddStruct.HIN_CD) & "', "
             SQLstr = SQLstr & "'" & FncEscSql(PI_AddStruct.GTANKA_FL) & "', "
             SQLstr = SQLstr & PI_AddStruct.SIR_TNK_NUKI & ", "
             SQLstr = SQLstr & PI_AddStruct.SIR_TNK_KOMI & ", "
             ' Both timestamps come from the server clock, not the client's.
-            SQLstr = SQLstr & "'" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
-            SQLstr = SQLstr & "'" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+            SQLstr = SQLstr & "'" & FK01.gcnnMain.GetSvrTime(False) & "',"
+            SQLstr = SQLstr & "'" & FK01.gcnnMain.GetSvrTime(False) & "',"
             SQLstr = SQLstr & "'" & FncEscSql(PI_AddStruct.INPMAN) & "' "
 
             SQLstr = SQLstr & ") "
@@ -689,7 +689,7 @@ Public Class CLS_M55_SirskTnk
                 ' transaction. The caller owns the transaction and must undo it on a nonzero
                 ' result.
                 ComErr = Database.BeginTrans()
-                If ComErr <> CommonDefs.Com01Err.Ok Then
+                If ComErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
@@ -701,7 +701,7 @@ Public Class CLS_M55_SirskTnk
             ComErr = Database.RunSql(SQLstr, RecCnt)
 
             '主キー重複
-            If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+            If ComErr = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_AddStruct.SIRSK_CD & "]、商品コード[" & PI_AddStruct.HIN_CD & "]、原単価区分[" & PI_AddStruct.GTANKA_FL & "])"
                 ' -100 signals a duplicate key so the caller can tell it apart from a lock (-115)
@@ -710,7 +710,7 @@ Public Class CLS_M55_SirskTnk
                 Exit Try
             End If
 
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 '他システム（FK以外）でﾛｯｸされている
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_AddStruct.SIRSK_CD & "]、商品コード[" & PI_AddStruct.HIN_CD & "]、原単価区分[" & PI_AddStruct.GTANKA_FL & "])"
@@ -718,7 +718,7 @@ Public Class CLS_M55_SirskTnk
                 Exit Try
             End If
 
-            If ComErr <> CommonDefs.Com01Err.Ok Then
+            If ComErr <> Com01Def.Com01Err.Ok Then
                 '登録失敗
                 PO_ErrMsg = "仕入先商品単価マスタの追加に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_AddStruct.SIRSK_CD & "]、商品コード[" & PI_AddStruct.HIN_CD & "]、原単価区分[" & PI_AddStruct.GTANKA_FL & "])"
@@ -761,7 +761,7 @@ Public Class CLS_M55_SirskTnk
         '           -100       他で更新されている
         '           -115       他でロック中
         Dim RtnInt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim Committed As Boolean = False
         Dim SQLstr As String
 
@@ -775,7 +775,7 @@ Public Class CLS_M55_SirskTnk
 
             If PI_CanCommit = True Then
                 ComErr = Database.BeginTrans()
-                If ComErr <> CommonDefs.Com01Err.Ok Then
+                If ComErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
@@ -799,7 +799,7 @@ Public Class CLS_M55_SirskTnk
             SQLstr = "UPDATE M55_SIRSK_HIN_TNK SET "
             SQLstr = SQLstr & " SIR_TNK_NUKI = " & PI_UpdStruct.SIR_TNK_NUKI & ", "
             SQLstr = SQLstr & " SIR_TNK_KOMI = " & PI_UpdStruct.SIR_TNK_KOMI & ", "
-            SQLstr = SQLstr & " MNT_YMD = '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+            SQLstr = SQLstr & " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             SQLstr = SQLstr & " INPMAN = '" & FncEscSql(PI_UpdStruct.INPMAN) & "', "
             ' Every successful update raises CNTER. That is what makes a second editor holding the
             ' old value fail with -100 in FncLockMyRec.
@@ -808,19 +808,19 @@ Public Class CLS_M55_SirskTnk
             SQLstr = SQLstr & " SIRSK_CD = '" & FncEscSql(PI_UpdStruct.SIRSK_CD) & "' AND "
             SQLstr = SQLstr & " HIN_CD = '" & FncEscSql(PI_UpdStruct.HIN_CD) & "' AND "
             SQLstr = SQLstr & " TANKA_FL = '" & FncEscSql(PI_UpdStruct.GTANKA_FL) & "' AND "
-            SQLstr = SQLstr & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            SQLstr = SQLstr & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             '更新
             ComErr = Database.RunSql(SQLstr, RecCnt)
 
             '他システム（FK以外）でﾛｯｸされている
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_UpdStruct.SIRSK_CD & "]、商品コード[" & PI_UpdStruct.HIN_CD & "]、原単価区分[" & PI_UpdStruct.GTANKA_FL & "])"
                 RtnInt = -115
                 Exit Try
 
-            ElseIf ComErr <> CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr <> Com01Def.Com01Err.Ok Then
                 '更新失敗
                 PO_ErrMsg = "仕入先商品単価マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_UpdStruct.SIRSK_CD & "]、商品コード[" & PI_UpdStruct.HIN_CD & "]、原単価区分[" & PI_UpdStruct.GTANKA_FL & "])"
@@ -868,7 +868,7 @@ Public Class CLS_M55_SirskTnk
         '           -115       他でロック中
 
         Dim RtnInt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim Committed As Boolean = False
         Dim SQLstr As String
         Dim RecCnt As Integer
@@ -880,7 +880,7 @@ Public Class CLS_M55_SirskTnk
 
             If PI_CanCommit = True Then
                 ComErr = Database.BeginTrans()
-                If ComErr <> CommonDefs.Com01Err.Ok Then
+                If ComErr <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 Else
@@ -897,20 +897,20 @@ Public Class CLS_M55_SirskTnk
             SQLstr = SQLstr & " SIRSK_CD = '" & FncEscSql(PI_DelStruct.SIRSK_CD) & "' AND "
             SQLstr = SQLstr & " HIN_CD = '" & FncEscSql(PI_DelStruct.HIN_CD) & "' AND "
             SQLstr = SQLstr & " TANKA_FL = '" & FncEscSql(PI_DelStruct.GTANKA_FL) & "' AND "
-            SQLstr = SQLstr & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            SQLstr = SQLstr & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             '削除
             ComErr = Database.RunSql(SQLstr, RecCnt)
 
             '他システム（FK以外）でﾛｯｸされている
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_DelStruct.SIRSK_CD & "]、商品コード[" & PI_DelStruct.HIN_CD & "]、原単価区分[" & PI_DelStruct.GTANKA_FL & "])"
                 RtnInt = -115
                 Exit Try
             End If
 
-            If ComErr <> CommonDefs.Com01Err.Ok Then
+            If ComErr <> Com01Def.Com01Err.Ok Then
                 '削除失敗
                 PO_ErrMsg = "仕入先商品単価マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_DelStruct.SIRSK_CD & "]、商品コード[" & PI_DelStruct.HIN_CD & "]、原単価区分[" & PI_DelStruct.GTANKA_FL & "])"
@@ -958,7 +958,7 @@ Public Class CLS_M55_SirskTnk
         Dim SQLstr As String
 
         Dim ClsRS As DataSet = Nothing
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         RtnInt = -255
         Try
@@ -978,16 +978,16 @@ Public Class CLS_M55_SirskTnk
             SQLstr = SQLstr & " SIRSK_CD = '" & FncEscSql(PI_Tnk.SIRSK_CD) & "' AND "
             SQLstr = SQLstr & " HIN_CD = '" & FncEscSql(PI_Tnk.HIN_CD) & "' AND "
             SQLstr = SQLstr & " TANKA_FL = '" & FncEscSql(PI_Tnk.GTANKA_FL) & "' AND "
-            SQLstr = SQLstr & " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            SQLstr = SQLstr & " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ClsRS = New DataSet
             ComErr = Database.ExecuteAdapter(SQLstr, ClsRS, "")
 
             '仮登録分からは一覧から外れているので選択されるわけがない
 
-            If ComErr <> CommonDefs.Com01Err.LockErr Then
+            If ComErr <> Com01Def.Com01Err.LockErr Then
                 Select Case ComErr
-                    Case CommonDefs.Com01Err.Ok
+                    Case Com01Def.Com01Err.Ok
                         ' Optimistic check. The caller passes the CNTER it displayed, and any save
                         ' in between has raised it by one (see FncUpdate). For example, a
                         ' displayed 3 against a stored 4 returns -100. A PI_OldCnter of -1 skips
@@ -1005,7 +1005,7 @@ Public Class CLS_M55_SirskTnk
 
                     ' Inv here means the key no longer exists. It returns -150, which FncUpdate
                     ' passes on unchanged.
-                    Case CommonDefs.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         '削除されている
                         PO_ErrMsg = "他の端末または他の処理により削除されています。"
                         PO_ErrMsg = PO_ErrMsg & "(仕入先商品単価マスタ　仕入先コード[" & PI_Tnk.SIRSK_CD & "]、商品コード[" & PI_Tnk.HIN_CD & "]、原単価区分[" & PI_Tnk.GTANKA_FL & "])"

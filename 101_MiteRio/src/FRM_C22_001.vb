@@ -44,7 +44,7 @@ Public Class FRM_C22_001
             InitChildCtrlAllowDrop(Me.pnlDelete)
 
             '権限チェック
-            If AppGlobals.FK01_Kengen_CanExecute(-1) = False Then
+            If FK01.FK01_Kengen_CanExecute(-1) = False Then
                 ' Without the permission the helper classes are not created here. The Finally
                 ' shows the message and sets DialogResult to Abort.
                 strErrMsg = "伝票インポートの実行権限がありません。"
@@ -53,17 +53,17 @@ Public Class FRM_C22_001
 
             ' These are shared members of SlipImportHelpers. Opening this form again replaces the
             ' instances used by the import and delete modules.
-            SlipImportHelpers.g_clsToksk = New CLS_M32_Toksk(AppGlobals.gcnnMain)   '取引先クラス初期処理
-            SlipImportHelpers.g_clsSirsk = New CLS_M42_Sirsk(AppGlobals.gcnnMain)   '仕入先クラス初期処理
-            SlipImportHelpers.g_clsTan = New CLS_M29_Tanto(AppGlobals.gcnnMain)   '担当者クラス初期処理
-            SlipImportHelpers.g_clsHin = New CLS_M52_Hin(AppGlobals.gcnnMain)     '品種マスタクラス初期処理
-            SlipImportHelpers.g_clsJyu = New OrderData(AppGlobals.gcnnMain)     '受注クラス初期処理
-            SlipImportHelpers.g_clsUri = New CLS_D11_Uri(AppGlobals.gcnnMain)     '売上クラス初期処理
-            SlipImportHelpers.g_clsHtu = New PurchaseOrderData(AppGlobals.gcnnMain)     '発注クラス初期処理
-            SlipImportHelpers.g_clsSir = New PurchaseClasses(AppGlobals.gcnnMain)     '仕入クラス初期処理
-            SlipImportHelpers.g_clsKaisyu = New CLS_M23_Kaisyu(AppGlobals.gcnnMain)     '回収条件クラス初期処理
-            SlipImportHelpers.g_clsKazei = New CLS_M01_Kazei(AppGlobals.gcnnMain)     '課税区分クラス初期処理
-            SlipImportHelpers.g_clsHinSyu = New ProductTypeRepository(AppGlobals.gcnnMain)   '品種種別クラス初期処理
+            SlipImportHelpers.g_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)   '取引先クラス初期処理
+            SlipImportHelpers.g_clsSirsk = New CLS_M42_Sirsk(FK01.gcnnMain)   '仕入先クラス初期処理
+            SlipImportHelpers.g_clsTan = New CLS_M29_Tanto(FK01.gcnnMain)   '担当者クラス初期処理
+            SlipImportHelpers.g_clsHin = New CLS_M52_Hin(FK01.gcnnMain)     '品種マスタクラス初期処理
+            SlipImportHelpers.g_clsJyu = New OrderData(FK01.gcnnMain)     '受注クラス初期処理
+            SlipImportHelpers.g_clsUri = New CLS_D11_Uri(FK01.gcnnMain)     '売上クラス初期処理
+            SlipImportHelpers.g_clsHtu = New PurchaseOrderData(FK01.gcnnMain)     '発注クラス初期処理
+            SlipImportHelpers.g_clsSir = New PurchaseClasses(FK01.gcnnMain)     '仕入クラス初期処理
+            SlipImportHelpers.g_clsKaisyu = New CLS_M23_Kaisyu(FK01.gcnnMain)     '回収条件クラス初期処理
+            SlipImportHelpers.g_clsKazei = New CLS_M01_Kazei(FK01.gcnnMain)     '課税区分クラス初期処理
+            SlipImportHelpers.g_clsHinSyu = New ProductTypeRepository(FK01.gcnnMain)   '品種種別クラス初期処理
 
             ' Paths start empty, so a type with no FilePath_ key in the ini shows an empty box.
             For iLoop As Integer = 0 To m_filePath.Length - 1
@@ -121,7 +121,7 @@ Public Class FRM_C22_001
         Dim enmPreviousDenpyoNo As enmTaisyo
 
         Try
-            iRtn = AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg)
+            iRtn = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg)
             If iRtn < 0 Then
                 Exit Try
             End If
@@ -140,7 +140,7 @@ Public Class FRM_C22_001
             m_joken.Initialize()
 
             'ウィンドウサイズを復元
-            iRtn = Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strWindowState)
+            iRtn = Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWindowState)
 
             ' FormClosing saves WindowState as its number, and CStr of the enum also gives the
             ' number, so both sides compare as digits. A saved Minimized state restores nothing
@@ -149,21 +149,21 @@ Public Class FRM_C22_001
                 If strWindowState = CStr(System.Windows.Forms.FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strWindowState <> CStr(System.Windows.Forms.FormWindowState.Minimized) Then
-                    iRtn = Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWindowState)
+                    iRtn = Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWindowState)
                     If iRtn = 0 And strWindowState <> "" Then
                         ' A non-numeric value makes CInt throw. That lands in the Catch and puts
                         ' the screen into InitErr.
                         Me.Width = CInt(strWindowState)
                     End If
-                    iRtn = Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWindowState)
+                    iRtn = Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWindowState)
                     If iRtn = 0 And strWindowState <> "" Then
                         Me.Height = CInt(strWindowState)
                     End If
-                    iRtn = Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWindowState)
+                    iRtn = Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWindowState)
                     If iRtn = 0 And strWindowState <> "" Then
                         Me.Top = CInt(strWindowState)
                     End If
-                    iRtn = Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWindowState)
+                    iRtn = Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWindowState)
                     If iRtn = 0 And strWindowState <> "" Then
                         Me.Left = CInt(strWindowState)
                     End If
@@ -266,13 +266,13 @@ Public Class FRM_C22_001
         Dim iRtn As Integer
 
         'ウィンドウサイズを保存
-        iRtn = Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+        iRtn = Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
         ' Width, height and position are saved even when maximized. Load reads them back only for
         ' a normal state.
-        iRtn = Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        iRtn = Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        iRtn = Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        iRtn = Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        iRtn = Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        iRtn = Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        iRtn = Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        iRtn = Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         Call FK01_WriteOpeLog("終了", "")
 
@@ -411,7 +411,7 @@ Public Class FRM_C22_001
             ' When a key is missing, the defaults are radAllErr, chkKoumokuId checked, Shift-JIS
             ' and tab. For radErr only "1" selects radAllErr; any other stored value selects
             ' radSeijoOnly.
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "radErr", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "radErr", strVal) = 0 Then
                 If strVal = "1" Then
                     radAllErr.Checked = True
                 Else
@@ -422,7 +422,7 @@ Public Class FRM_C22_001
             End If
 
             ' Only "0" unchecks chkKoumokuId. Any other value, or a missing key, checks it.
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "chkKoumokuId", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "chkKoumokuId", strVal) = 0 Then
                 If strVal = "0" Then
                     chkKoumokuId.Checked = False
                 Else
@@ -434,7 +434,7 @@ Public Class FRM_C22_001
 
             ' Any stored value other than "ShiftJIS" selects UTF-8, and any Separator other than
             ' "Tab" selects comma. These values match what WriteIni writes.
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "CharactorCode", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "CharactorCode", strVal) = 0 Then
                 If strVal = "ShiftJIS" Then
                     radMoji_ShiftJIS.Checked = True
                 Else
@@ -444,7 +444,7 @@ Public Class FRM_C22_001
                 radMoji_ShiftJIS.Checked = True
             End If
 
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Separator", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Separator", strVal) = 0 Then
                 If strVal = "Tab" Then
                     radKugiri_Tab.Checked = True
                 Else
@@ -455,7 +455,7 @@ Public Class FRM_C22_001
             End If
             ' Uri is the fallback when the key is missing, empty or names no type.
             PO_SelectedDenpyoNo = enmTaisyo.Uri
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SelectedDenpyo", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SelectedDenpyo", strVal) = 0 Then
                 If strVal <> "" Then
                     ' 0 To 3 covers the four entries of m_RadSyori. The ini holds the enum name,
                     ' not the number.
@@ -468,19 +468,19 @@ Public Class FRM_C22_001
                 End If
             End If
 
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Jyu", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Jyu", strVal) = 0 Then
                 m_filePath(0) = strVal
             End If
 
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Uri", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Uri", strVal) = 0 Then
                 m_filePath(1) = strVal
             End If
 
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Htu", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Htu", strVal) = 0 Then
                 m_filePath(2) = strVal
             End If
 
-            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Sir", strVal) = 0 Then
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Sir", strVal) = 0 Then
                 m_filePath(3) = strVal
             End If
 
@@ -505,44 +505,44 @@ Public Class FRM_C22_001
 
         Try
             If radAllErr.Checked = True Then
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "radErr", "1")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "radErr", "1")
             Else
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "radErr", "0")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "radErr", "0")
             End If
 
             If chkKoumokuId.Checked = True Then
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "chkKoumokuId", "1")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkKoumokuId", "1")
             Else
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "chkKoumokuId", "0")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "chkKoumokuId", "0")
             End If
 
             If radMoji_ShiftJIS.Checked = True Then
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "CharactorCode", "ShiftJIS")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "CharactorCode", "ShiftJIS")
             Else
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "CharactorCode", "UTF-8")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "CharactorCode", "UTF-8")
             End If
 
             If radKugiri_Tab.Checked = True Then
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Separator", "Tab")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Separator", "Tab")
             Else
-                Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Separator", "Comma")
+                Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Separator", "Comma")
             End If
 
             ' If no import radio is checked, SelectedDenpyo is not written and the ini keeps its
             ' previous value.
             For iLoop As Integer = 0 To m_RadSyori.Length - 1
                 If m_RadSyori(iLoop).Checked Then
-                    Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SelectedDenpyo", CType(iLoop, enmTaisyo).ToString())
+                    Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SelectedDenpyo", CType(iLoop, enmTaisyo).ToString())
                     Exit For
                 End If
             Next
 
             ' m_filePath holds the current box only after FormClosing has copied it in; WriteIni
             ' itself does not read txtFilePath.
-            Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Jyu", m_filePath(0))
-            Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Uri", m_filePath(1))
-            Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Htu", m_filePath(2))
-            Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath_Sir", m_filePath(3))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Jyu", m_filePath(0))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Uri", m_filePath(1))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Htu", m_filePath(2))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath_Sir", m_filePath(3))
 
             iRtn = 0
 
@@ -1009,7 +1009,7 @@ Public Class FRM_C22_001
             m_BgKick.Initialize()
             ' The run log sits in the program's log folder and is named from the constant plus the
             ' type name, e.g. データインポート実行ログ受注 for orders.
-            Call Com05_PathBuild(AppGlobals.gstrMyLogDirNm, C_JIKKOLOG_FILENAME & m_SyoriNm(m_taisyo), strJikkoLogPath)
+            Call Com05_PathBuild(FK01.gstrMyLogDirNm, C_JIKKOLOG_FILENAME & m_SyoriNm(m_taisyo), strJikkoLogPath)
 
             Dim chrKugiri As Char
             Dim enmMojiCode As enmCharactorCode
@@ -1143,7 +1143,7 @@ Public Class FRM_C22_001
             End With
 
             Try
-                Call Com05_PathBuild(AppGlobals.gstrMyLogDirNm, "インポートデータ削除エラー（受注）_" & Now.ToString("yyyyMMddHHmmss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & ".txt", m_sErrLogFullPath)
+                Call Com05_PathBuild(FK01.gstrMyLogDirNm, "インポートデータ削除エラー（受注）_" & Now.ToString("yyyyMMddHHmmss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & ".txt", m_sErrLogFullPath)
             Catch ex As Exception
                 Dim objStack As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
                 m_TorikomiResult.ErrMsg = "エラーログのファイルのフルパスの作成に失敗しました。" & ControlChars.CrLf _
@@ -1227,7 +1227,7 @@ Public Class FRM_C22_001
             End With
 
             Try
-                Call Com05_PathBuild(AppGlobals.gstrMyLogDirNm, "インポートデータ削除エラー（売上）_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
+                Call Com05_PathBuild(FK01.gstrMyLogDirNm, "インポートデータ削除エラー（売上）_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
             Catch ex As Exception
                 Dim objStack As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
                 m_TorikomiResult.ErrMsg = "エラーログのファイルのフルパスの作成に失敗しました。" & ControlChars.CrLf _
@@ -1309,7 +1309,7 @@ Public Class FRM_C22_001
             End With
 
             Try
-                Call Com05_PathBuild(AppGlobals.gstrMyLogDirNm, "インポートデータ削除エラー（発注）_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
+                Call Com05_PathBuild(FK01.gstrMyLogDirNm, "インポートデータ削除エラー（発注）_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
             Catch ex As Exception
                 Dim objStack As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
                 m_TorikomiResult.ErrMsg = "エラーログのファイルのフルパスの作成に失敗しました。" & ControlChars.CrLf _
@@ -1391,7 +1391,7 @@ Public Class FRM_C22_001
             End With
 
             Try
-                Call Com05_PathBuild(AppGlobals.gstrMyLogDirNm, "インポートデータ削除エラー（仕入）_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
+                Call Com05_PathBuild(FK01.gstrMyLogDirNm, "インポートデータ削除エラー（仕入）_" & Format(Now, "yyyyMMddHHmmss") & ".txt", m_sErrLogFullPath)
             Catch ex As Exception
                 Dim objStack As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
                 m_TorikomiResult.ErrMsg = "エラーログのファイルのフルパスの作成に失敗しました。" & ControlChars.CrLf _

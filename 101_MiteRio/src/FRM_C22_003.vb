@@ -30,10 +30,10 @@ Public Class FRM_C22_003
             ' A zero return and a non-empty value are both needed to move the form. StartPosition
             ' is Manual, so Top and Left set here are honoured. A non-numeric value makes CInt
             ' throw, which ends in the Abort path below.
-            If IniFileHelper.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strSetInit) = 0 And strSetInit <> "" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", strSetInit) = 0 And strSetInit <> "" Then
                 Me.Top = CInt(strSetInit)
             End If
-            If IniFileHelper.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strSetInit) = 0 And strSetInit <> "" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", strSetInit) = 0 And strSetInit <> "" Then
                 Me.Left = CInt(strSetInit)
             End If
 
@@ -78,8 +78,8 @@ Public Class FRM_C22_003
     ''' </summary>
     Private Sub FRM_C22_003_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         'システムＩＮＩ－ＰＧ別設定ファイル書き込み
-        IniFileHelper.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileHelper.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
     End Sub
 
     Private Sub FRM_C22_003_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown

@@ -49,7 +49,7 @@ Partial Module HtuBodyImport
                     ' text even when an error is recorded.
                     PO_newRow.Item("HTU_NO") = PI_sImpCol.Trim
                     '採番方法をマニュアル入力としている場合
-                    If g_Saiban.SaibanHou_Htu = Definitions.genmSaibanHou.Nyuryoku Then
+                    If g_Saiban.SaibanHou_Htu = FKDef.genmSaibanHou.Nyuryoku Then
                         If PO_newRow("HTU_NO").ToString = "" Then
                             ' Error rows are reported 1-based, while PI_Row is 0-based; for
                             ' example, PI_Row 0 is reported as row 1.
@@ -87,7 +87,7 @@ Partial Module HtuBodyImport
                             ' a shorter or differently formatted value would compare character by
                             ' character.
                             If (gunyINP_MIN_YMD_JYUHTU > PO_newRow("DEN_YMD").ToString) Then
-                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "発注日が受発注入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、取込処理できません。")
+                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "発注日が受発注入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、取込処理できません。")
                                 PO_blnErrFlg = True
                             End If
                         End If
@@ -98,7 +98,7 @@ Partial Module HtuBodyImport
                             ' gunyINP_MAX_YMD_JYUHTU passes. Likewise, a date equal to the lower
                             ' bound passes the check above.
                             If (PO_newRow("DEN_YMD").ToString > gunyINP_MAX_YMD_JYUHTU) Then
-                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "発注日が受発注入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、取込処理できません。")
+                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "発注日が受発注入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、取込処理できません。")
                                 PO_blnErrFlg = True
                             End If
                         End If
@@ -187,7 +187,7 @@ Partial Module HtuBodyImport
                     ' cannot index g_SirskLst. The index is read back from the row as an Object
                     ' and used late-bound, which Option Strict Off allows.
                     If (PO_newRow("SirskLstIdx") >= 0) Then
-                        If g_SirskLst(PO_newRow("SirskLstIdx")).SirskMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                        If g_SirskLst(PO_newRow("SirskLstIdx")).SirskMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "仕入先の使用区分が「使用する」ではありません。")
                             PO_blnErrFlg = True
                         End If
@@ -250,7 +250,7 @@ Partial Module HtuBodyImport
                     ' Only a found staff entry is checked for SIYO_KBN. A row whose code was
                     ' cleared by the lookup is not checked again.
                     If (PO_newRow("TanLstIdx") >= 0) Then
-                        If g_TanLst(PO_newRow("TanLstIdx")).TanMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                        If g_TanLst(PO_newRow("TanLstIdx")).TanMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "担当者の使用区分が「使用する」ではありません。")
                             PO_blnErrFlg = True
                         End If
@@ -293,7 +293,7 @@ Partial Module HtuBodyImport
                     PO_newRow("ChokusoLstIdx") = key
                     key = -1
                     If (PO_newRow("ChokusoLstIdx") >= 0) Then
-                        If g_ChokusoLst(PO_newRow("ChokusoLstIdx")).ChokusoMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                        If g_ChokusoLst(PO_newRow("ChokusoLstIdx")).ChokusoMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "直送先の使用区分が「使用する」ではありません。")
                             PO_blnErrFlg = True
                         End If
@@ -524,7 +524,7 @@ Partial Module HtuBodyImport
                     PO_newRow("SoukoLstIdx") = key
                     key = -1
                     If (PO_newRow("SoukoLstIdx") >= 0) Then
-                        If g_SoukoLst(PO_newRow("SoukoLstIdx")).SoukoMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                        If g_SoukoLst(PO_newRow("SoukoLstIdx")).SoukoMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "倉庫の使用区分が「使用する」ではありません。")
                             PO_blnErrFlg = True
                         End If
@@ -560,7 +560,7 @@ Partial Module HtuBodyImport
                     PO_newRow("HinLstIdx") = key
                     key = -1
                     If (PO_newRow("HinLstIdx") >= 0) Then
-                        If g_HinLst(PO_newRow("HinLstIdx")).HinMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                        If g_HinLst(PO_newRow("HinLstIdx")).HinMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "商品の使用区分が「使用する」ではありません。")
                             PO_blnErrFlg = True
                         End If
@@ -608,7 +608,7 @@ Partial Module HtuBodyImport
                     PO_newRow("KazeiLstIdx") = key
                     key = -1
                     If (PO_newRow("KazeiLstIdx") >= 0) Then
-                        If g_KazeiLst(PO_newRow("KazeiLstIdx")).KazeiMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                        If g_KazeiLst(PO_newRow("KazeiLstIdx")).KazeiMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "課税区分の使用区分が「使用する」ではありません。")
                             PO_blnErrFlg = True
                         End If

@@ -19,7 +19,7 @@ Partial Module HtuBodyImport
         Dim intRet As Integer = 0
         Try
             '問３．採番方法の不一致チェック（手入力の場合、発注（No）項目をチェック）
-            If g_Saiban.SaibanHou_Htu = Definitions.genmSaibanHou.Nyuryoku Then
+            If g_Saiban.SaibanHou_Htu = FKDef.genmSaibanHou.Nyuryoku Then
                 ' With manual numbering, the order number column must both be mapped for import
                 ' and be non-blank in each row.
                 If SlipImportHelpers.IsKoumokuSelected("HTU_NO") = False Then
@@ -45,7 +45,7 @@ Partial Module HtuBodyImport
 
             '現掛区分と伝区の整合性チェック
             Select Case CType(PO_newRow("GENKAKE_FL"), Integer)
-                Case Definitions.genmGenKakeFl.Kake
+                Case FKDef.genmGenKakeFl.Kake
                     Select Case PO_newRow("DENKU_CD").ToString
                         Case "010", "012", "013", "090", "091", "014"
                         Case Else
@@ -53,7 +53,7 @@ Partial Module HtuBodyImport
                             PO_blnErrFlg = True
                     End Select
 
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     Select Case PO_newRow("DENKU_CD").ToString
                         Case "020", "022", "023", "090", "091"
                         Case Else
@@ -61,7 +61,7 @@ Partial Module HtuBodyImport
                             PO_blnErrFlg = True
                     End Select
 
-                Case Definitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     Select Case PO_newRow("DENKU_CD").ToString
                         Case "030", "032", "033", "090", "091"
                         Case Else
@@ -145,7 +145,7 @@ Partial Module HtuBodyImport
                 ' A negative KazeiLstIdx skips the tax classification and effective date checks.
                 If CType(PO_newRow("KazeiLstIdx"), Integer) >= 0 Then
                     '課税区分は仕入の条件
-                    If g_KazeiLst(CType(PO_newRow("KazeiLstIdx"), Integer)).KazeiMst.ZEIBUN <> Definitions.genmZeibun.Sirire Then
+                    If g_KazeiLst(CType(PO_newRow("KazeiLstIdx"), Integer)).KazeiMst.ZEIBUN <> FKDef.genmZeibun.Sirire Then
                         SlipImportHelpers.AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "課税区分コードが不正です。課税区分分類が「仕入」の課税区分を指定してください。")
                         PO_blnErrFlg = True
                     End If
@@ -160,11 +160,11 @@ Partial Module HtuBodyImport
                         End If
                     End If
                     If CType(PO_newRow("SirskLstIdx"), Integer) >= 0 Then
-                        If g_SirskLst(CType(PO_newRow("SirskLstIdx"), Integer)).SirskMst.TAX_PROC_FL = Definitions.genmTaxProcFl.Nasi Then
+                        If g_SirskLst(CType(PO_newRow("SirskLstIdx"), Integer)).SirskMst.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi Then
                             ' This override runs after the tax code checks above. Those checks
                             ' judge the imported code, and then a supplier whose TAX_PROC_FL is
                             ' Nasi always gets gunyHIKZI_SIR_CD instead.
-                            PO_newRow("KAZEI_CD") = AppGlobals.gunyHIKZI_SIR_CD
+                            PO_newRow("KAZEI_CD") = FK01.gunyHIKZI_SIR_CD
                         End If
                     End If
                 End If
@@ -178,7 +178,7 @@ Partial Module HtuBodyImport
                 ' requirement is Need.
                 Case "010", "012", "020", "022", "030", "032"
                     If CType(PO_newRow("HinLstIdx"), Integer) >= 0 Then
-                        If g_HinLst(CType(PO_newRow("HinLstIdx"), Integer)).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need Then
+                        If g_HinLst(CType(PO_newRow("HinLstIdx"), Integer)).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
                             If PO_newRow("SOUKO_CD").ToString = "" Then
                                 SlipImportHelpers.AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "在庫管理要の商品は倉庫の指定が必須です。")
                                 PO_blnErrFlg = True
@@ -238,7 +238,7 @@ Partial Module HtuBodyImport
     '------------------------------------------------------
     ' 発注Hdリスト作成処理
     '------------------------------------------------------
-    Private Function MakeHtuLst(ByRef PI_frmSyori As ProgressForm, _
+    Private Function MakeHtuLst(ByRef PI_frmSyori As FRM_COM09_001, _
           ByRef PO_sLineArray() As String, _
           ByVal PI_IsIncludeHeader As Boolean, _
           ByRef PO_ErrMsg As String) As Integer
@@ -442,9 +442,9 @@ Label_exit:
             ' their initialized values.
             PO_HdStruct.Initialize()
 
-            PO_HdStruct.KAISYA_CD = AppGlobals.gstrKaiCd
+            PO_HdStruct.KAISYA_CD = FK01.gstrKaiCd
 
-            If g_Saiban.SaibanHou_Htu = Definitions.genmSaibanHou.Nyuryoku Then
+            If g_Saiban.SaibanHou_Htu = FKDef.genmSaibanHou.Nyuryoku Then
                 PO_HdStruct.HTU_NO = PI_ImpData("HTU_NO").ToString
             Else
                 ' With automatic numbering, the number is left blank here.
@@ -456,7 +456,7 @@ Label_exit:
             PO_HdStruct.DEN_YMD = PI_ImpData("DEN_YMD").ToString
             ' SETL_YMD is derived from the slip date. A result of -100 means the date is older
             ' than the oldest registered fiscal period.
-            iRetCd = AppGlobals.FK01_CalcKessanYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.SETL_YMD)
+            iRetCd = FK01.FK01_CalcKessanYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.SETL_YMD)
             If iRetCd <> 0 Then
                 If iRetCd = -100 Then
                     PO_ErrMsg = "登録されている販売年度情報の最古の決算期より古い日付を" & vbCrLf & "発注日に指定することはできません。"
@@ -475,8 +475,8 @@ Label_exit:
                 PO_HdStruct.SIRSK_NM2 = PI_ImpData("SIRSK_NM2").ToString.Trim
                 PO_HdStruct.GOTANTOU = PI_ImpData("GOTANTOU").ToString
 
-                PO_HdStruct.GENKAKE_FL = CType(PI_ImpData("GENKAKE_FL"), Definitions.genmGenKakeFl)
-                PO_HdStruct.TAX_PROC_FL = CType(PI_ImpData("TAX_PROC_FL"), Definitions.genmTaxProcFl)
+                PO_HdStruct.GENKAKE_FL = CType(PI_ImpData("GENKAKE_FL"), FKDef.genmGenKakeFl)
+                PO_HdStruct.TAX_PROC_FL = CType(PI_ImpData("TAX_PROC_FL"), FKDef.genmTaxProcFl)
                 PO_HdStruct.TAN_CD = PI_ImpData("TAN_CD").ToString
                 PO_HdStruct.BUKA_CD = PI_ImpData("BUKA_CD").ToString        '部課コード
                 PO_HdStruct.JIGYOU_CD = PI_ImpData("JIGYOU_CD").ToString    '事業コード
@@ -505,7 +505,7 @@ Label_exit:
 
                 PO_HdStruct.DENHA_FL = 0
                 PO_HdStruct.IMPORT_FL = 1
-                PO_HdStruct.INPMAN = AppGlobals.gstrInpMan
+                PO_HdStruct.INPMAN = FK01.gstrInpMan
 
                 ' A negative supplier index leaves the rounding flags at their initialized values.
                 If CType(PI_ImpData("SirskLstIdx"), Integer) >= 0 Then

@@ -43,13 +43,13 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = Definitions.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
 
             '------------------------------------------------------------------------' 在庫用品の場合に、倉庫を反映させる
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
                 ' A negative HinLstIdx means the product has no master entry. In that case neither
                 ' warehouse nor unit weight is taken, and both keep the values Initialize left.
-                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need) Then
+                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need) Then
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString().Trim()    '倉庫コード
                 End If
             End If
@@ -109,13 +109,13 @@ Partial Module HtuBodyImport
                     ' The foreign unit price is converted at the header rate and rounded to
                     ' gKetaTANKA_SYOSU_DISP decimals using the header's rounding mode KNG_HSU_FL.
                     ' For example, GAI_TANKA 1.25 at RATE 110.5 gives 138.125 before rounding.
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP,
-                                                                                                     CType(PO_HdStruct.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)   'レート反映後の単価***3  20220216
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP,
+                                                                                                     CType(PO_HdStruct.KNG_HSU_FL, Com07.Com07_RoundKbn), False)   'レート反映後の単価***3  20220216
                     ' The yen amount is converted from GAI_KIN, not from TANKA times quantity, and
                     ' is rounded to whole units. For example, GAI_KIN 12.50 at RATE 110.5 gives
                     ' 1381.25, which becomes 1381 or 1382 depending on KNG_HSU_FL.
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0,
-                                                 CType(PO_HdStruct.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)               'レート反映後の金額
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0,
+                                                 CType(PO_HdStruct.KNG_HSU_FL, Com07.Com07_RoundKbn), False)               'レート反映後の金額
                 End If
 
             Else        '20220216
@@ -158,7 +158,7 @@ Partial Module HtuBodyImport
             lw_NouKi_YMD = PO_HdStruct.NOUKI_YMD        '納期年月日
             ' The rate is looked up by tax class and the header delivery date, so the same
             ' KAZEI_CD can yield different rates on headers with different dates.
-            PO_BdStruct.ZEIRIT = TaxRateModule.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, PO_BdStruct.KAZEI_CD, lw_NouKi_YMD)     '税率***4
+            PO_BdStruct.ZEIRIT = MDL_FK14.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, PO_BdStruct.KAZEI_CD, lw_NouKi_YMD)     '税率***4
 
             ' Tax must run after KIN is final, including the rate conversion, because ZEIOFF and
             ' ZEI are derived from the yen KIN together with the header's tax processing and
@@ -170,7 +170,7 @@ Partial Module HtuBodyImport
             End If
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan          '作業者
+            PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
             PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
 
             ' A calculation failure does not stop the row. The detail is still filled and the
@@ -225,11 +225,11 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = Definitions.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
 
             '------------------------------------------------------------------------' 在庫用品の場合に、倉庫を反映させる
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
-                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need) Then
+                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need) Then
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString().Trim()    '倉庫コード
                 End If
             End If
@@ -275,10 +275,10 @@ Partial Module HtuBodyImport
                     PO_BdStruct.TANKA = 0
                     PO_BdStruct.KIN = 0
                 Else
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP,
-                                                                                                     CType(PO_HdStruct.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)   'レート反映後の単価***3  20220216
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0,
-                                                 CType(PO_HdStruct.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)               'レート反映後の金額
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP,
+                                                                                                     CType(PO_HdStruct.KNG_HSU_FL, Com07.Com07_RoundKbn), False)   'レート反映後の単価***3  20220216
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0,
+                                                 CType(PO_HdStruct.KNG_HSU_FL, Com07.Com07_RoundKbn), False)               'レート反映後の金額
                 End If
 
             Else        '20220216
@@ -306,7 +306,7 @@ Partial Module HtuBodyImport
             ' The line's own NOUKI_YMD was just cleared, so the tax rate date still comes from the
             ' header.
             lw_NouKi_YMD = PO_HdStruct.NOUKI_YMD        '納期年月日
-            PO_BdStruct.ZEIRIT = TaxRateModule.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, PO_BdStruct.KAZEI_CD, lw_NouKi_YMD)     '税率***4
+            PO_BdStruct.ZEIRIT = MDL_FK14.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, PO_BdStruct.KAZEI_CD, lw_NouKi_YMD)     '税率***4
 
             If SlipImportHelpers.AutoCalc_LineZei(PO_BdStruct.KIN, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL,
                                 PO_BdStruct.ZEIRIT, PO_BdStruct.ZEIOFF, PO_BdStruct.ZEI, PO_ErrMsg) <> 0 Then
@@ -315,7 +315,7 @@ Partial Module HtuBodyImport
             End If
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan          '作業者
+            PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
             PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
 
             If lw_HasErr Then
@@ -365,7 +365,7 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = Definitions.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
 
             ' SOUKO_CD is never assigned in this builder, so it keeps the value Initialize left
             ' even for stock-managed items.
@@ -415,10 +415,10 @@ Partial Module HtuBodyImport
                     PO_BdStruct.TANKA = 0
                     PO_BdStruct.KIN = 0
                 Else
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP,
-                                                                                                     CType(PO_HdStruct.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)   'レート反映後の単価***3  20220216
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0,
-                                                 CType(PO_HdStruct.KNG_HSU_FL, RoundingUtil.Com07_RoundKbn), False)               'レート反映後の金額
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP,
+                                                                                                     CType(PO_HdStruct.KNG_HSU_FL, Com07.Com07_RoundKbn), False)   'レート反映後の単価***3  20220216
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0,
+                                                 CType(PO_HdStruct.KNG_HSU_FL, Com07.Com07_RoundKbn), False)               'レート反映後の金額
                 End If
 
             Else        '20220216
@@ -446,7 +446,7 @@ Partial Module HtuBodyImport
             ' NOUKI_YMD on the line is empty here, so the tax rate date is taken from the header
             ' instead.
             lw_NouKi_YMD = PO_HdStruct.NOUKI_YMD        '納期年月日
-            PO_BdStruct.ZEIRIT = TaxRateModule.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, PO_BdStruct.KAZEI_CD, lw_NouKi_YMD)     '税率***4
+            PO_BdStruct.ZEIRIT = MDL_FK14.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, PO_BdStruct.KAZEI_CD, lw_NouKi_YMD)     '税率***4
 
             If SlipImportHelpers.AutoCalc_LineZei(PO_BdStruct.KIN, PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL,
                                 PO_BdStruct.ZEIRIT, PO_BdStruct.ZEIOFF, PO_BdStruct.ZEI, PO_ErrMsg) <> 0 Then
@@ -455,7 +455,7 @@ Partial Module HtuBodyImport
             End If
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan          '作業者
+            PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
             PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
 
             If lw_HasErr Then
@@ -508,7 +508,7 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = Definitions.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
             PO_BdStruct.SOUKO_CD = ""                                   '倉庫コード
             PO_BdStruct.HIN_CD = ""                                     '品名コード
 
@@ -549,7 +549,7 @@ Partial Module HtuBodyImport
             PO_BdStruct.ZEI = 0          '消費税額
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan          '作業者
+            PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
             PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
 
             ' This builder records nothing in m_ImpErrLst. It returns 0 unless an exception

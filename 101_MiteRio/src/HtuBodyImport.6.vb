@@ -34,7 +34,7 @@ Partial Module HtuBodyImport
         Dim bAutoCalcZei As Boolean = False
         Dim strDenKu As String = ""
         ' Tax lines are numbered from gunyTAX_LAST_LINE_NO, adding 1 per tax line.
-        Dim LineNo As Integer = AppGlobals.gunyTAX_LAST_LINE_NO
+        Dim LineNo As Integer = FK01.gunyTAX_LAST_LINE_NO
 
         Try
 
@@ -70,7 +70,7 @@ Partial Module HtuBodyImport
             '消費税計算
             'ZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZ
             Select Case PO_HdStruct.TAX_PROC_FL
-                Case Definitions.genmTaxProcFl.DenUti     '伝票内消費税
+                Case FKDef.genmTaxProcFl.DenUti     '伝票内消費税
 
                     '自動計算伝票
                     If AutoCalcDenpyoZei(PO_HdStruct.TAX_PROC_FL, _
@@ -81,7 +81,7 @@ Partial Module HtuBodyImport
                     End If
                     bAutoCalcZei = True
 
-                Case Definitions.genmTaxProcFl.DenSoto, Definitions.genmTaxProcFl.DenMeisaiSoto    '伝票総額消費税、明細総額消費税
+                Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto    '伝票総額消費税、明細総額消費税
                     '自動計算伝票
                     If AutoCalcDenpyoZei(PO_HdStruct.TAX_PROC_FL, _
                                          PO_HdStruct.TAX_HSU_FL, _
@@ -107,7 +107,7 @@ Partial Module HtuBodyImport
                             If HtuBdStruct.KAZEI_CD = g_TotalByZeirit(i).KAZEI_CD AndAlso _
                                 HtuBdStruct.ZEIRIT = g_TotalByZeirit(i).ZEIRIT Then
                                 '伝票内消費税の場合は、本体額から端数を引く
-                                If PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+                                If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                                     HtuBdStruct.ZEIOFF -= g_TotalByZeirit(i).HasuuZei
                                     HtuBdStruct.ZEI += g_TotalByZeirit(i).HasuuZei
                                     HtuBdStruct.IKKATUZEI = g_TotalByZeirit(i).IKKATUZEI
@@ -128,10 +128,10 @@ Partial Module HtuBodyImport
 
 
             Select Case PO_HdStruct.GENKAKE_FL
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     ' Any GENKAKE_FL other than Cash or Mae falls through to 965.
                     strDenKu = "975"
-                Case Definitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     strDenKu = "985"
                 Case Else
                     strDenKu = "965"
@@ -140,8 +140,8 @@ Partial Module HtuBodyImport
             'ZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZ
             '消費税行追加（明細総額消費税、伝票総額消費税の場合）
             'ZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZZ
-            If (PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto OrElse _
-            PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto) Then
+            If (PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto OrElse _
+            PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto) Then
                 If g_TotalByZeirit.Count > 0 Then
 
                     '課税コード、消費税率の順に出力（特殊処理）
@@ -160,7 +160,7 @@ Partial Module HtuBodyImport
                             HtuBdStruct.HMEI_SEQ = PI_MaxBodySeq '発注明細SEQ
                             HtuBdStruct.LINE_NO = LineNo
                             HtuBdStruct.DENKU_CD = strDenKu '伝区(965or975or985)
-                            HtuBdStruct.HIN_CD = AppGlobals.gunyZEI_CD    '品コード
+                            HtuBdStruct.HIN_CD = FK01.gunyZEI_CD    '品コード
                             HtuBdStruct.HIN_NM1 = "消費税"
                             HtuBdStruct.HIN_SYU_CD = g_sHinSyuCd_Zei '品種コード
 
@@ -172,7 +172,7 @@ Partial Module HtuBodyImport
                             HtuBdStruct.IKKATUZEI = aTotalByZeirit(i).IKKATUZEI
                             '//修正 2014/06/25　伝票内消費税の端数処理を仕様変更
 
-                            HtuBdStruct.INPMAN = AppGlobals.gstrInpMan
+                            HtuBdStruct.INPMAN = FK01.gstrInpMan
 
                             'データクラスへの更新指示（新規追加）
                             HtuBdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add
@@ -211,7 +211,7 @@ ExitFunction:
     ''' <param name="PO_SaiWrnMsg">警告メッセージ（再仕入対象が発生した場合）</param>
     ''' <returns>0:正常終了　0以外:異常終了</returns>
     ''' <remarks></remarks>
-    Private Function InsertHtuDataFromList(ByRef PI_frmSyori As ProgressForm, _
+    Private Function InsertHtuDataFromList(ByRef PI_frmSyori As FRM_COM09_001, _
                                            ByRef PO_ErrMsg As String, _
                                            ByRef PO_SaiWrnMsg As String) As Integer
         Dim RtnInt As Integer = -255
@@ -225,7 +225,7 @@ ExitFunction:
             PO_SaiWrnMsg = ""
 
             ' One server time is taken for the whole import, so all slips get the same timestamp.
-            Dim strTime As String = AppGlobals.gcnnMain.GetSvrTime(False)
+            Dim strTime As String = FK01.gcnnMain.GetSvrTime(False)
 
             '処理中画面フォームの初期設定
             PI_frmSyori.ShowProgress(2, 0, _htuHeaders.Count)
@@ -302,13 +302,13 @@ ExitFunction:
         Dim RtnInt As Integer = -255
 
         Dim IntRtn As Integer
-        Dim COM_RTN As CommonDefs.Com01Err
+        Dim COM_RTN As Com01Def.Com01Err
 
         Dim strTime As String
 
         Dim bMinyu As Boolean = False
 
-        Dim frmSyori As ProgressForm = Nothing
+        Dim frmSyori As FRM_COM09_001 = Nothing
 
         '作業用DataSet
         Dim dstCom As DataSet = Nothing
@@ -320,7 +320,7 @@ ExitFunction:
             m_ImpErrLst.Clear()
 
             '登録処理中画面表示
-            frmSyori = New ProgressForm(PI_OwnerForm, _
+            frmSyori = New FRM_COM09_001(PI_OwnerForm, _
                                         True, _
                                         New String() {"削除データの読み込み", "発注データの削除"})
 
@@ -328,7 +328,7 @@ ExitFunction:
             frmSyori.ShowProgress(0, 0, 2)
 
             ' All deleted slips share this one server time.
-            strTime = AppGlobals.gcnnMain.GetSvrTime(False)
+            strTime = FK01.gcnnMain.GetSvrTime(False)
 
             ' The inner joins and DISTINCT return each imported header once if any of its body
             ' lines has a receipt row. If one such order exists, the whole bulk delete stops and
@@ -336,11 +336,11 @@ ExitFunction:
             Dim strSQL As String = MakeSqlHtuNyuuka_Check(PO_ErrMsg)
 
             dstCom = New DataSet
-            COM_RTN = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, dstCom, "")
+            COM_RTN = FK01.gcnnMain.ExecuteAdapter(strSQL, dstCom, "")
             Select Case COM_RTN
                 ' Ok is the branch where received orders were found. Every row is logged and the
                 ' method returns -50 without starting a transaction.
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
 
                     '仕入が発生している場合、エラーリストに追加する
                     For i As Integer = 0 To dstCom.Tables(0).Rows.Count - 1
@@ -366,7 +366,7 @@ ExitFunction:
 
                 ' Inv is treated as "no received orders", and only this branch goes on to read and
                 ' delete slips.
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     ' Step 0 has a maximum of 2: one count after the check query and one after the
                     ' slip list is read.
@@ -418,7 +418,7 @@ ExitFunction:
                     ' The transaction opens only after the slip list is read. From here on, bMinyu
                     ' marks it as open, so Finally rolls back every delete on a cancel, a failed
                     ' slip or an exception. Only the Commit path clears it.
-                    COM_RTN = AppGlobals.gcnnMain.BeginTrans()
+                    COM_RTN = FK01.gcnnMain.BeginTrans()
                     If COM_RTN <> 0 Then
                         PO_ErrMsg = "トランザクションの開始に失敗しました。"
 
@@ -462,7 +462,7 @@ ExitFunction:
                     aHtuHd.Clear()
 
                     'コミット
-                    AppGlobals.gcnnMain.Commit()
+                    FK01.gcnnMain.Commit()
 
                     ' This is cleared after Commit so that Finally does not roll back the
                     ' committed work.
@@ -492,7 +492,7 @@ ExitFunction:
 
             '未完了分があればロールバック
             If bMinyu = True Then
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 bMinyu = False
             End If
 
@@ -556,7 +556,7 @@ ExitFunction:
                 If .HtuNo_Fr <> "" Then
                     ' Only an exact match is used here. The value is left-padded to 9 characters
                     ' to compare with HTU_NO as stored.
-                    sbSQL.AppendLine(" JH.HTU_NO = '" & SqlFormatter.Com06_ForSql(.HtuNo_Fr.Trim.PadLeft(9), False) & "' AND ")
+                    sbSQL.AppendLine(" JH.HTU_NO = '" & Com06.Com06_ForSql(.HtuNo_Fr.Trim.PadLeft(9), False) & "' AND ")
                 End If
 
                 '作上日Fr
@@ -573,7 +573,7 @@ ExitFunction:
                 sbSQL.AppendLine(" JH.IMPORT_FL = " & CShort(PurchaseOrderData.enmImportFl.Import) & " AND ")
 
                 '会社コード
-                sbSQL.AppendLine(" JH.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+                sbSQL.AppendLine(" JH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
                 sbSQL.AppendLine("ORDER BY ")
                 sbSQL.AppendLine(" JH.HDATA_NO ASC ")

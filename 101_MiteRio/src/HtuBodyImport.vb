@@ -103,7 +103,7 @@ Partial Module HtuBodyImport
                     Case 0
                         ' HTU_NO becomes an importable field only when SaibanHou_Htu is Nyuryoku;
                         ' otherwise the label stays empty and is not added.
-                        If g_Saiban.SaibanHou_Htu = Definitions.genmSaibanHou.Nyuryoku Then
+                        If g_Saiban.SaibanHou_Htu = FKDef.genmSaibanHou.Nyuryoku Then
                             oneLabel.labelTag = "HTU_NO"
                             oneLabel.labelText = "発注No"
                             oneLabel.isHdCol = True
@@ -203,12 +203,12 @@ Partial Module HtuBodyImport
                         oneLabel.labelTag = "ADR3"
                         oneLabel.labelText = "直送先住所３"
                         oneLabel.colType = enmColType.str
-                        oneLabel.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        oneLabel.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 15
                         oneLabel.labelTag = "ADR4"
                         oneLabel.labelText = "直送先住所４"
                         oneLabel.colType = enmColType.str
-                        oneLabel.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        oneLabel.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 16
                         oneLabel.labelTag = "TELNO"
                         oneLabel.labelText = "電話番号"
@@ -249,18 +249,18 @@ Partial Module HtuBodyImport
                         oneLabel.labelTag = "TUKA_CD"
                         oneLabel.labelText = "通貨コード"
                         oneLabel.colType = enmColType.str
-                        oneLabel.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        oneLabel.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 36
                         oneLabel.labelTag = "RATE"
                         oneLabel.labelText = "レート"
                         oneLabel.colType = enmColType.dec
-                        oneLabel.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        oneLabel.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 37
                         oneLabel.labelTag = "SHIP_VIA"
                         oneLabel.labelText = "Ship Via"
                         oneLabel.colType = enmColType.str
-                        oneLabel.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        oneLabel.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     ' These empty cases keep the count running. Removing a number sends it to Case
                     ' Else, which ends the loop and drops every label after it. Renumbering also
                     ' moves labelPoint.
@@ -297,7 +297,7 @@ Partial Module HtuBodyImport
                         oneLabel.colType = enmColType.str
                     Case 2
                         oneLabel.labelTag = "KIKAKU"
-                        oneLabel.labelText = AppGlobals.gstrKIKAKU_TITLE
+                        oneLabel.labelText = FK01.gstrKIKAKU_TITLE
                         oneLabel.colType = enmColType.str
                     Case 3
                         oneLabel.labelTag = "TANI_NM"
@@ -335,12 +335,12 @@ Partial Module HtuBodyImport
                         oneLabel.labelTag = "GAI_TANKA"
                         oneLabel.labelText = "外貨単価"
                         oneLabel.colType = enmColType.dec
-                        oneLabel.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        oneLabel.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 19
                         oneLabel.labelTag = "GAI_KIN"
                         oneLabel.labelText = "外貨金額"
                         oneLabel.colType = enmColType.dec
-                        oneLabel.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        oneLabel.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 20
                         oneLabel.labelTag = "BIKOU"
                         oneLabel.labelText = "備考１"
@@ -402,7 +402,7 @@ Partial Module HtuBodyImport
         Dim wrkRtn As Integer
 
         Dim IsBeginTranDone As Boolean = False
-        Dim FrmSyori As ProgressForm = Nothing
+        Dim FrmSyori As FRM_COM09_001 = Nothing
 
         Dim sw As StreamWriter = Nothing 'ログ作成用 
 
@@ -435,18 +435,18 @@ Partial Module HtuBodyImport
 
             ' A result above RTN_OK leaves g_sHinSyuCd_Zei empty and the import goes on; only a
             ' result below RTN_OK aborts with -255.
-            wrkRtn = ItemSearch.FK02_Search_Hin(AppGlobals.gunyZEI_CD, False, ItemSearch.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            wrkRtn = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If wrkRtn = RTN_OK Then
 
                 '商品種別のキーコード（消費税）→ 発注コードに付け替え
-                g_sHinSyuCd_Zei = ItemSearch.gusrFK02_Hin.HIN_SYU_CD_HTU
+                g_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_HTU
             ElseIf wrkRtn < RTN_OK Then
 
                 GoTo EXT
             End If
 
             '基本発注伝区の設定
-            wrkRtn = DenkuLookup.FK07_SetDenkuLst("0", g_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
+            wrkRtn = FK07.FK07_SetDenkuLst("0", g_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
             If wrkRtn <> RTN_OK Then
 
                 ' Code 15 is reported as missing 発注伝区 master data; any other failure keeps
@@ -469,7 +469,7 @@ Partial Module HtuBodyImport
             Next
 
             '処理中画面用フォーム
-            FrmSyori = New ProgressForm(PI_OwnerForm, True,
+            FrmSyori = New FRM_COM09_001(PI_OwnerForm, True,
                                         New String() {
                                         "インポートファイルの読み込み",
                                         "登録する伝票データの内容を作成",
@@ -634,7 +634,7 @@ Partial Module HtuBodyImport
             'テーブルにデータをセット
 
             'トランザクション開始
-            If AppGlobals.gcnnMain.BeginTrans <> 0 Then
+            If FK01.gcnnMain.BeginTrans <> 0 Then
                 ' BeginTrans returned nonzero, meaning failure. No transaction is open, so
                 ' IsBeginTranDone stays False.
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -653,7 +653,7 @@ Partial Module HtuBodyImport
             Select Case wrkRtn
                 Case RTN_OK
                     'コミット
-                    AppGlobals.gcnnMain.Commit()
+                    FK01.gcnnMain.Commit()
 
                     ' Cleared after Commit so the Finally does not roll back a committed
                     ' transaction.
@@ -700,7 +700,7 @@ Partial Module HtuBodyImport
             If IsBeginTranDone = True Then
                 'ロールバック
 
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 IsBeginTranDone = False
             End If
 
@@ -735,7 +735,7 @@ EXT:
     ''' </summary>
     ''' <returns>0：正常、0以外：エラー</returns>
     ''' <remarks></remarks>
-    Private Function ReadImportDataToList(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadImportDataToList(ByRef PI_frmSyori As FRM_COM09_001,
                                           ByRef PO_sLineArray() As String,
                                           ByVal PI_Separator As Char,
                                           ByVal PI_FullPath As String,

@@ -17,7 +17,7 @@ Partial Module ImportDataMapper
     ''' <param name="PI_IsIncludeHeader">項目名の行を含む場合はTrue</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ格納用</param>
     ''' <returns>0=正常、100=キャンセル、-255=異常</returns>
-    Private Function ReadImportDataToList(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadImportDataToList(ByRef PI_frmSyori As FRM_COM09_001,
                                    ByRef PO_sLineArray() As String,
                                    ByVal PI_Separator As Char,
                                    ByVal PI_FullPath As String,

@@ -79,11 +79,11 @@ Partial Module ImportDataMapper
                             ' layout. A blank limit turns that side off. The two limits are tested
                             ' independently, so one date can produce two messages.
                             If Trim(gunyINP_MIN_YMD) <> "" AndAlso gunyINP_MIN_YMD > PO_newRow("DEN_YMD").ToString Then
-                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, String.Concat("仕入日が入力可能年月日自(", SqlFormatter.ToYMDFormat(gunyINP_MIN_YMD, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD), ")未満のため、取込処理できません。"))
+                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, String.Concat("仕入日が入力可能年月日自(", Com06.ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD), ")未満のため、取込処理できません。"))
                                 PO_blnErrFlg = True
                             End If
                             If Trim(gunyINP_MAX_YMD) <> "" AndAlso PO_newRow("DEN_YMD").ToString > gunyINP_MAX_YMD Then
-                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, String.Concat("仕入日が入力可能年月日至(", SqlFormatter.ToYMDFormat(gunyINP_MAX_YMD, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD), ")超のため、取込処理できません。"))
+                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, String.Concat("仕入日が入力可能年月日至(", Com06.ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD), ")超のため、取込処理できません。"))
                                 PO_blnErrFlg = True
                             End If
                         End If
@@ -472,7 +472,7 @@ Partial Module ImportDataMapper
                     ' lngRtn is reused here to hold the position returned by FK07_GetDenkuIdx, not
                     ' a status code. Any value other than C_INIT_NEG1 counts as found and skips
                     ' the error below.
-                    lngRtn = DenkuLookup.FK07_GetDenkuIdx(g_DenkuAll, PO_newRow("DENKU_CD").ToString)
+                    lngRtn = FK07.FK07_GetDenkuIdx(g_DenkuAll, PO_newRow("DENKU_CD").ToString)
                     If lngRtn <> C_INIT_NEG1 Then
                         GoTo PROC_EXIT
                     End If
@@ -548,7 +548,7 @@ Partial Module ImportDataMapper
                 Case "KIKAKU" '規格
                     PO_newRow("KIKAKU") = PI_sImpCol.Trim
                     If Com06_StrCut(PO_newRow("KIKAKU"), 40, "L", False) <> CStr(PO_newRow("KIKAKU")) Then
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, AppGlobals.gstrKIKAKU_TITLE & "が" & 40 & "バイトを超えています。")
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, FK01.gstrKIKAKU_TITLE & "が" & 40 & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
                 Case "LOT_NO" 'LOTNo

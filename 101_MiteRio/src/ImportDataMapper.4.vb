@@ -110,7 +110,7 @@ Partial Module ImportDataMapper
                 '仕入先コード１のみの時
                 If CInt(PO_newRow("SirskLstIdx")) >= 0 Then
                     Dim wrk_SimeYmd As String = ""
-                    lngRtn = AppGlobals.FK01_CalcSimeYmd(PO_newRow("DEN_YMD").ToString,
+                    lngRtn = FK01.FK01_CalcSimeYmd(PO_newRow("DEN_YMD").ToString,
                                                  g_SimeYmdChkArgs.SIME_TYPE,
                                                  g_SimeYmdChkArgs.SIME_YMD,
                                                  g_SimeYmdChkArgs.KET_MD,
@@ -209,7 +209,7 @@ Partial Module ImportDataMapper
             If PO_newRow("TUKA_CD").ToString.Trim = "JPY" Then
                 PO_newRow("RATE") = 1
             ElseIf Not SlipImportHelpers.IsKoumokuSelected("RATE") Then
-                PO_newRow("RATE") = ExchangeRateModule.FK25_GetRate(PO_newRow("TUKA_CD").ToString, PO_newRow("DEN_YMD").ToString)
+                PO_newRow("RATE") = MDL_FK25.FK25_GetRate(PO_newRow("TUKA_CD").ToString, PO_newRow("DEN_YMD").ToString)
             End If
 
 
@@ -250,7 +250,7 @@ Partial Module ImportDataMapper
             If CInt(PO_newRow("HinLstIdx")) >= 0 Then
                 ' For a product that is not lot-managed, lot number and sell-by date are
                 ' cleared even if they were imported.
-                If g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.LOT_FL <> Definitions.genmLotFl.Lot Then
+                If g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.LOT_FL <> FKDef.genmLotFl.Lot Then
                     PO_newRow("LOT_NO") = ""
                     PO_newRow("SELL_BY_YMD") = ""
                 End If
@@ -276,7 +276,7 @@ Partial Module ImportDataMapper
 
             ' Always recalculated, after KAZEI_CD is final, from the tax code and slip date. A
             ' blanked tax code from a failed lookup is passed through as empty.
-            PO_newRow("ZEIRIT") = TaxRateModule.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, CStr(PO_newRow("KAZEI_CD")).Trim, CStr(PO_newRow("DEN_YMD")).Trim)
+            PO_newRow("ZEIRIT") = MDL_FK14.FK14_GetZeirit(SlipImportHelpers.g_KazeiAll, CStr(PO_newRow("KAZEI_CD")).Trim, CStr(PO_newRow("DEN_YMD")).Trim)
 
             ' "-1" in an imported column is treated as not given, so the product master value
             ' is used instead.

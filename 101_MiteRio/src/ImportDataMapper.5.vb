@@ -272,7 +272,7 @@ Final:
     ''' <summary>
     ''' インポートファイルの内容からコンバートしたデータをリストに蓄積する。
     ''' </summary>
-    Private Function MakeSirLst(ByRef PI_frmSyori As ProgressForm, ByRef PO_sLineArray() As String, ByVal PI_IsIncludeHeader As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeSirLst(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_sLineArray() As String, ByVal PI_IsIncludeHeader As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim LC_Sts As Integer = -255
         Dim LW_Sts As Integer

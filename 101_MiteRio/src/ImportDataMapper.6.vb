@@ -32,10 +32,10 @@ Partial Module ImportDataMapper
 
             ' ヘッダデータの設定 
             ' 会社コード   
-            PO_HdStruct.KAISYA_CD = AppGlobals.gstrKaiCd
+            PO_HdStruct.KAISYA_CD = FK01.gstrKaiCd
 
             ' 伝票番号
-            If g_Saiban.SaibanHou_Sir = Definitions.genmSaibanHou.Nyuryoku Then
+            If g_Saiban.SaibanHou_Sir = FKDef.genmSaibanHou.Nyuryoku Then
                 ' The slip number is read from the file only when numbering is by input. Otherwise
                 ' it stays 0 here. A non-numeric value throws and returns -255.
                 PO_HdStruct.DEN_NO = CType(PI_ImpData("DEN_NO"), Integer)
@@ -55,7 +55,7 @@ Partial Module ImportDataMapper
             PO_HdStruct.TIKU_CD = PI_ImpData("TIKU_CD").ToString
 
             '9) ->決算期間マスタより算出する
-            RtnCd = AppGlobals.FK01_CalcKessanYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.SETL_YMD)
+            RtnCd = FK01.FK01_CalcKessanYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.SETL_YMD)
             ' Only code -100 gets its own message. Any other nonzero code is still listed, but
             ' with an empty message.
             If RtnCd <> 0 Then
@@ -69,13 +69,13 @@ Partial Module ImportDataMapper
                 wErrFlg = True
             Else
                 '10) ->月次処理年月マスタより算出する
-                AppGlobals.FK01_CalcMonSimYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.MON_SIMYMD)
+                FK01.FK01_CalcMonSimYmd(PO_HdStruct.DEN_YMD, PO_HdStruct.MON_SIMYMD)
 
                 ' 締日付
-                PO_HdStruct.SIME_YMD = SqlFormatter.Com06_DDto99(PI_ImpData("SIME_YMD").ToString)
+                PO_HdStruct.SIME_YMD = Com06.Com06_DDto99(PI_ImpData("SIME_YMD").ToString)
 
                 ' 計上区分
-                PO_HdStruct.KEIJO_FL = CType(PI_ImpData("KEIJO_FL"), Definitions.genmKeijoFl)
+                PO_HdStruct.KEIJO_FL = CType(PI_ImpData("KEIJO_FL"), FKDef.genmKeijoFl)
 
                 ' 仕入先
                 If CInt(PI_ImpData("SirskLstIdx")) >= 0 Then
@@ -147,7 +147,7 @@ Partial Module ImportDataMapper
                 ' メモ        
                 PO_HdStruct.MEMO = PI_ImpData("MEMO").ToString.Trim
 
-                PO_HdStruct.SIR_DEN_TYPE_FL = Definitions.genmSirDenTypeFl.Normal
+                PO_HdStruct.SIR_DEN_TYPE_FL = FKDef.genmSirDenTypeFl.Normal
                 PO_HdStruct.SIR_DATA_NO = 0
                 PO_HdStruct.SIR_DEN_NO = 0
                 PO_HdStruct.HAIFU_SUMI_FL = 0
@@ -163,7 +163,7 @@ Partial Module ImportDataMapper
                 PO_HdStruct.IMPORT_FL = 1
 
                 ' 入力者
-                PO_HdStruct.INPMAN = AppGlobals.gstrInpMan
+                PO_HdStruct.INPMAN = FK01.gstrInpMan
 
                 ' 自動計算
                 If CInt(PI_ImpData("SirskLstIdx")) >= 0 Then
@@ -254,7 +254,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.UMEI_SEQ = 0
 
             ' 倉庫コード
-            If CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need Then
+            If CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
                 ' A warehouse is set only for items whose master requires inventory. Otherwise
                 ' SOUKO_CD stays at its Initialize value.
                 PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim
@@ -266,7 +266,7 @@ Partial Module ImportDataMapper
             ' 規格
             PO_BdStruct.KIKAKU = PO_ImpData("KIKAKU").ToString
             ' ロット対象  in ("110","120","130")
-            If CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.LOT_FL = Definitions.genmLotFl.Lot Then
+            If CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.LOT_FL = FKDef.genmLotFl.Lot Then
                 ' Lot number and expiry are kept only for lot-managed items on DENKU_CD 110, 120
                 ' or 130. All other lines get empty lot data.
                 If PO_BdStruct.DENKU_CD = "110" OrElse PO_BdStruct.DENKU_CD = "120" OrElse PO_BdStruct.DENKU_CD = "130" Then
@@ -333,14 +333,14 @@ Partial Module ImportDataMapper
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, wKENTA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, wKENTA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Else
                             ' 個数入力の場合
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, wKENTA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, wKENTA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         End If
                     Else
@@ -356,8 +356,8 @@ Partial Module ImportDataMapper
                     PO_BdStruct.TANKA = 0
                     PO_BdStruct.KIN = 0
                 Else
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
                 End If
             Else
                 ' 単価
@@ -371,14 +371,14 @@ Partial Module ImportDataMapper
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Else
                             ' 個数入力の場合
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         End If
                     Else
@@ -396,7 +396,7 @@ Partial Module ImportDataMapper
             '算出した消費税率をセットする
             wDenYmd = PO_HdStruct.DEN_YMD
             ' The rate depends on the slip date, so DEN_YMD must be set before this call.
-            PO_BdStruct.ZEIRIT = TaxRateModule.FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, wDenYmd)
+            PO_BdStruct.ZEIRIT = MDL_FK14.FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, wDenYmd)
             ' 以下税額は明細毎に計算する
             ' 税額
             '税明細項目はマージのみでは入力されないともに、伝票前処理で自動計算を行う。 2011/11/14
@@ -409,7 +409,7 @@ Partial Module ImportDataMapper
             End If
 
             ' 一括消費税   
-            If PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti AndAlso PO_HdStruct.GENKAKE_FL = Definitions.genmGenKakeFl.Kake Then
+            If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti AndAlso PO_HdStruct.GENKAKE_FL = FKDef.genmGenKakeFl.Kake Then
                 If PO_BdStruct.DENKU_CD.Trim = "114" Then
                     PO_BdStruct.IKKATUZEI = PO_BdStruct.ZEI
                     PO_BdStruct.KAIK_IKKATUZEI = 0
@@ -430,28 +430,28 @@ Partial Module ImportDataMapper
             ' These use the row's own KIN, not PO_BdStruct.KIN. On the foreign-currency path they
             ' can differ from the converted yen amount.
             If PO_BdStruct.SUR <> 0 Then
-                wTanka = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                wTanka = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
             Else
                 wTanka = 0
             End If
             If PO_BdStruct.JUR <> 0 Then
-                wJurTanka = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                wJurTanka = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
             Else
                 wJurTanka = 0
             End If
 
             ' 単価オフ率
-            If PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+            If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                 If PO_BdStruct.G_TANKA_FL = "K" Then
                     PO_BdStruct.TANKA_ZEIOFF = (wTanka * 100) / (100 + PO_BdStruct.ZEIRIT)
-                    PO_BdStruct.TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, AppGlobals.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
+                    PO_BdStruct.TANKA_ZEIOFF = Com07.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, FK01.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
                     PO_BdStruct.JUR_TANKA_ZEIOFF = (PO_BdStruct.TANKA * 100) / (100 + PO_BdStruct.ZEIRIT)
-                    PO_BdStruct.JUR_TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.JUR_TANKA_ZEIOFF, AppGlobals.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
+                    PO_BdStruct.JUR_TANKA_ZEIOFF = Com07.COM07_RoundDecimal(PO_BdStruct.JUR_TANKA_ZEIOFF, FK01.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
                 Else
                     PO_BdStruct.TANKA_ZEIOFF = (PO_BdStruct.TANKA * 100) / (100 + PO_BdStruct.ZEIRIT)
-                    PO_BdStruct.TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, AppGlobals.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
+                    PO_BdStruct.TANKA_ZEIOFF = Com07.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, FK01.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
                     PO_BdStruct.JUR_TANKA_ZEIOFF = (wJurTanka * 100) / (100 + PO_BdStruct.ZEIRIT)
-                    PO_BdStruct.JUR_TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.JUR_TANKA_ZEIOFF, AppGlobals.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
+                    PO_BdStruct.JUR_TANKA_ZEIOFF = Com07.COM07_RoundDecimal(PO_BdStruct.JUR_TANKA_ZEIOFF, FK01.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
                 End If
             ElseIf PO_BdStruct.G_TANKA_FL = "K" Then
                 PO_BdStruct.TANKA_ZEIOFF = wTanka
@@ -476,7 +476,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.CHECK_MK = CType(PO_ImpData("CHECK_MK"), Integer)
 
             '入力者  
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             ' Both the error and success paths mark the line as an addition before returning.
             PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add

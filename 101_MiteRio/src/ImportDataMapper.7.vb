@@ -71,7 +71,7 @@ Partial Module ImportDataMapper
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
                 ' A warehouse code is set only for items whose master requires inventory;
                 ' otherwise SOUKO_CD keeps the value Initialize gave it.
-                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need Then
+                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim
                 End If
             End If
@@ -137,13 +137,13 @@ Partial Module ImportDataMapper
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, iKetaTanka, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, iKetaTanka, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, iKetaTanka, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, iKetaTanka, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         End If
                     Else
@@ -162,8 +162,8 @@ Partial Module ImportDataMapper
                     ' TANKA * SUR need not equal KIN. E.g. GAI_KIN 12.34 at RATE 150 gives KIN
                     ' 1851; the unit price is rounded to display decimals and the amount to whole
                     ' yen, both with the header's KNG_HSU_FL.
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
                 End If
             Else
                 If SlipImportHelpers.IsKoumokuSelected("TANKA") = True Then
@@ -175,13 +175,13 @@ Partial Module ImportDataMapper
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         End If
                     Else
@@ -224,12 +224,12 @@ Partial Module ImportDataMapper
             '配賦金額
             PO_BdStruct.HAIFU_KIN = 0
             '単価（税抜）の計算
-            If PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+            If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                 ' In this tax mode TANKA is treated as including tax and the tax is taken out;
                 ' e.g. TANKA 1100 at ZEIRIT 10 gives 1100 * 100 / 110 = 1000. This needs ZEIRIT
                 ' from the lookup above, so keep the rate step before it.
                 PO_BdStruct.TANKA_ZEIOFF = (PO_BdStruct.TANKA * 100) / (100 + PO_BdStruct.ZEIRIT)
-                PO_BdStruct.TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, AppGlobals.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
+                PO_BdStruct.TANKA_ZEIOFF = Com07.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, FK01.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
             Else
                 ' In the other tax modes the unit price is used as it stands as the tax-exclusive
                 ' price.
@@ -247,7 +247,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.CHECK_MK = PO_ImpData("CHECK_MK")
 
             '入力担当者
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示
             PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
@@ -381,13 +381,13 @@ Partial Module ImportDataMapper
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, iKetaTanka, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, iKetaTanka, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, iKetaTanka, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, iKetaTanka, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         End If
                     Else
@@ -400,8 +400,8 @@ Partial Module ImportDataMapper
                     PO_BdStruct.TANKA = 0
                     PO_BdStruct.KIN = 0
                 Else
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
                 End If
             Else
                 If SlipImportHelpers.IsKoumokuSelected("TANKA") = True Then
@@ -413,13 +413,13 @@ Partial Module ImportDataMapper
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, AppGlobals.gKetaTANKA_SYOSU_DISP, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         End If
                     Else
@@ -456,9 +456,9 @@ Partial Module ImportDataMapper
             '配賦金額
             PO_BdStruct.HAIFU_KIN = 0
             '単価（税抜）の計算
-            If PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti Then
+            If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
                 PO_BdStruct.TANKA_ZEIOFF = (PO_BdStruct.TANKA * 100) / (100 + PO_BdStruct.ZEIRIT)
-                PO_BdStruct.TANKA_ZEIOFF = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, AppGlobals.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
+                PO_BdStruct.TANKA_ZEIOFF = Com07.COM07_RoundDecimal(PO_BdStruct.TANKA_ZEIOFF, FK01.gKetaTANKA_SYOSU_CALC, PO_HdStruct.TAX_HSU_FL, False)
             Else
                 PO_BdStruct.TANKA_ZEIOFF = PO_BdStruct.TANKA
             End If
@@ -474,7 +474,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.CHECK_MK = PO_ImpData("CHECK_MK")
 
             '入力担当者
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示
             PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
@@ -610,7 +610,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.CHECK_MK = PO_ImpData("CHECK_MK")
 
             '入力担当者
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示
             PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add

@@ -27,7 +27,7 @@ Partial Module ImportDataMapper
         Dim TourokubiYms As String = ""
         Dim KasiErr As Boolean = False                                                          '掛のエラーフラグ
         Dim GenErr As Boolean = False                                                           '現のエラーフラグ
-        Dim MeiLineNo As Integer = AppGlobals.gunyTAX_LAST_LINE_NO                               '消費税行の行No
+        Dim MeiLineNo As Integer = FK01.gunyTAX_LAST_LINE_NO                               '消費税行の行No
 
         Try
             PO_ErrMsg = ""
@@ -50,7 +50,7 @@ Partial Module ImportDataMapper
 
             '伝票の消費税の処理区分が自動計算の場合
             Select Case PO_HdStruct.TAX_PROC_FL
-                Case Definitions.genmTaxProcFl.DenUti                                                  '伝票内で消費税計算
+                Case FKDef.genmTaxProcFl.DenUti                                                  '伝票内で消費税計算
                     '自動計算
                     e = SlipImportHelpers.AutoCalcDenpyoZei_Sir(PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL, _
                                           PO_HdStruct.GENKAKE_FL, PO_ErrMsg, False)
@@ -59,7 +59,7 @@ Partial Module ImportDataMapper
                     End If
                     BeanProcFl = True
 
-                Case Definitions.genmTaxProcFl.DenSoto, Definitions.genmTaxProcFl.DenMeisaiSoto           '伝票の外で消費税計算(請求・帳合い共) 
+                Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto           '伝票の外で消費税計算(請求・帳合い共) 
                     '自動計算
                     e = SlipImportHelpers.AutoCalcDenpyoZei_Sir(PO_HdStruct.TAX_PROC_FL, PO_HdStruct.TAX_HSU_FL, _
                                           PO_HdStruct.GENKAKE_FL, PO_ErrMsg, False)
@@ -80,8 +80,8 @@ Partial Module ImportDataMapper
                             tBdStruct = PO_HdStruct.Bd(Meisaiidx)
                             If tBdStruct.KAZEI_CD = SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).KAZEI_CD _
                             AndAlso tBdStruct.ZEIRIT = SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).ZEIRIT Then
-                                If (PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenUti) Then
-                                    If (PO_HdStruct.GENKAKE_FL = Definitions.genmGenKakeFl.Kake) Then
+                                If (PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti) Then
+                                    If (PO_HdStruct.GENKAKE_FL = FKDef.genmGenKakeFl.Kake) Then
                                         If tBdStruct.DENKU_CD.Trim() = "114" Then                           '消費税は消費税計の行にセットする
                                             If GenErr = False Then
                                                 ' The rounding remainder for this rate moves from
@@ -123,7 +123,7 @@ Partial Module ImportDataMapper
                                         tBdStruct.IKKATUZEI = SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).IKKATUZEI
                                     End If
                                 Else
-                                    If (PO_HdStruct.GENKAKE_FL = Definitions.genmGenKakeFl.Kake) Then
+                                    If (PO_HdStruct.GENKAKE_FL = FKDef.genmGenKakeFl.Kake) Then
                                         If tBdStruct.DENKU_CD.Trim() = "114" Then     '消費税は消費税計の行にセットする
                                             If GenErr = False Then
                                                 ' Outside in-slip calculation only ZEI takes the
@@ -152,7 +152,7 @@ Partial Module ImportDataMapper
                                 ' only, so the scan stops once both flags are set. In-slip
                                 ' calculation keeps scanning so every matching line gets its split
                                 ' fields.
-                                If PO_HdStruct.TAX_PROC_FL <> Definitions.genmTaxProcFl.DenUti Then
+                                If PO_HdStruct.TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti Then
                                     If KasiErr = True Then
                                         If GenErr = True Then
                                             Exit For
@@ -170,16 +170,16 @@ Partial Module ImportDataMapper
             Dim sDenkuCd_Zei As String
             '消費税計行に出力する伝票区分コード
             Select Case PO_HdStruct.GENKAKE_FL
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     sDenkuCd_Zei = "975"
-                Case Definitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     sDenkuCd_Zei = "985"
                 Case Else
                     sDenkuCd_Zei = "965"
             End Select
 
-            If PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenSoto _
-            OrElse PO_HdStruct.TAX_PROC_FL = Definitions.genmTaxProcFl.DenMeisaiSoto Then     '消費税計の行を追加
+            If PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenSoto _
+            OrElse PO_HdStruct.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then     '消費税計の行を追加
                 If SlipImportHelpers.g_TotalByZeirit.Count > 0 Then
                     ' Sorted by KAZEI_CD then ZEIRIT so tax lines get MEI_SEQ and LINE_NO in a
                     ' fixed order, whatever order the rates appeared in the slip.
@@ -195,7 +195,7 @@ Partial Module ImportDataMapper
                             tBdStruct.MEI_SEQ = PI_MaxBodySeq
                             tBdStruct.LINE_NO = MeiLineNo
                             tBdStruct.DENKU_CD = sDenkuCd_Zei
-                            tBdStruct.HIN_CD = AppGlobals.gunyZEI_CD
+                            tBdStruct.HIN_CD = FK01.gunyZEI_CD
                             tBdStruct.HIN_NM1 = "消費税"
                             tBdStruct.HIN_SYU_CD = SlipImportHelpers.g_sHinSyuCd_Zei
                             tBdStruct.KAZEI_CD = syouhizeiArray(TaxIdx).KAZEI_CD
@@ -203,7 +203,7 @@ Partial Module ImportDataMapper
                             tBdStruct.IKKATUZEI = syouhizeiArray(TaxIdx).IKKATUZEI
                             tBdStruct.KAIK_IKKATUZEI = syouhizeiArray(TaxIdx).Kake_IKKATUZEI
                             tBdStruct.MIHA_IKKATUZEI = syouhizeiArray(TaxIdx).Syokeihi_IKKATUZEI
-                            tBdStruct.INPMAN = AppGlobals.gstrInpMan
+                            tBdStruct.INPMAN = FK01.gstrInpMan
                             tBdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
                             PO_HdStruct.Bd.Add(tBdStruct)
                             PI_MaxBodySeq += 1
@@ -214,7 +214,7 @@ Partial Module ImportDataMapper
             End If
 
             '支払締日のチェック
-            e = AppGlobals.FK01_CheckSimeYmd(PO_HdStruct.SIME_YMD, _
+            e = FK01.FK01_CheckSimeYmd(PO_HdStruct.SIME_YMD, _
                 SlipImportHelpers.g_SimeYmdChkArgs, Kaz_CD, TourokubiYms, PO_ErrMsg)
             If e <> 0 Then
                 Exit Function               'ERR:
@@ -222,9 +222,9 @@ Partial Module ImportDataMapper
 
             ' A payment schedule is rebuilt only for posted credit slips of a supplier with
             ' per-transaction closing. Every other slip gets DeleteOnly with a zero amount.
-            If PO_HdStruct.GENKAKE_FL = Definitions.genmGenKakeFl.Kake _
-            AndAlso PI_Sirsk.SIME_TYPE = Definitions.genmSimeType.Tudo _
-            AndAlso PO_HdStruct.KEIJO_FL = Definitions.genmKeijoFl.Sumi Then
+            If PO_HdStruct.GENKAKE_FL = FKDef.genmGenKakeFl.Kake _
+            AndAlso PI_Sirsk.SIME_TYPE = FKDef.genmSimeType.Tudo _
+            AndAlso PO_HdStruct.KEIJO_FL = FKDef.genmKeijoFl.Sumi Then
                 '都度締・掛け・計上済みの場合、掛け・消費税を取得
                 Dim GokeiKin As Decimal = 0            '合計金額
                 Dim UtiA_Kaik_Ikkatuzei As Decimal = 0 '内訳A掛計の一括消
@@ -344,7 +344,7 @@ Partial Module ImportDataMapper
                 For i As Integer = 0 To .SimeYmdLst.Count - 1
                     ' Dates are normalized through Com06_DDto99 both here and when stored, so
                     ' lookups match however the date arrives.
-                    If .SimeYmdLst(i).SIME_YMD.Trim = SqlFormatter.Com06_DDto99(PI_SimeYmd).Trim Then
+                    If .SimeYmdLst(i).SIME_YMD.Trim = Com06.Com06_DDto99(PI_SimeYmd).Trim Then
                         SimeYmdIdx = i
                         Exit For
                     End If
@@ -361,7 +361,7 @@ Partial Module ImportDataMapper
                         Case -100                               '支払締切済
                             '締日のエラーフラグに入力エラーを保持する()
                             tSimeYmd.Initialize()
-                            tSimeYmd.SIME_YMD = SqlFormatter.Com06_DDto99(PI_SimeYmd).Trim
+                            tSimeYmd.SIME_YMD = Com06.Com06_DDto99(PI_SimeYmd).Trim
                             tSimeYmd.ErrMsg = PanicMessage
                             .SimeYmdLst.Add(tSimeYmd)
                             SimeYmdIdx = .SimeYmdLst.Count - 1
@@ -377,7 +377,7 @@ Partial Module ImportDataMapper
 
                     '締日を追加
                     tSimeYmd.Initialize()
-                    tSimeYmd.SIME_YMD = SqlFormatter.Com06_DDto99(PI_SimeYmd).Trim
+                    tSimeYmd.SIME_YMD = Com06.Com06_DDto99(PI_SimeYmd).Trim
                     .SimeYmdLst.Add(tSimeYmd)
                     SimeYmdIdx = .SimeYmdLst.Count - 1
 
@@ -434,16 +434,16 @@ AddTo_Fin:
 
             ' The check applies only when gunySIHAKYOKA_KBN is 0 and the supplier has a last
             ' closing date; otherwise every date passes with 0.
-            If AppGlobals.gunySIHAKYOKA_KBN = 0 Then       '買掛オプション
+            If FK01.gunySIHAKYOKA_KBN = 0 Then       '買掛オプション
                 If Trim(PI_Sirsk.SHA_SIM_YMD) <> "" Then        '最終支払締日あり
                     Dim tmpSirsk_Smdd_yymd As String
                     Dim tmpIsetteiYyyyymmdd As String
                     Dim tmpTorihiki_Smdd_yymdForDisplay As String
                     '支払締日の締切チェックを行う
-                    tmpSirsk_Smdd_yymd = SqlFormatter.Com06_99toDD(PI_Sirsk.SHA_SIM_YMD)             '最終支払締日
-                    tmpIsetteiYyyyymmdd = SqlFormatter.Com06_99toDD(PI_SimeYmd)
+                    tmpSirsk_Smdd_yymd = Com06.Com06_99toDD(PI_Sirsk.SHA_SIM_YMD)             '最終支払締日
+                    tmpIsetteiYyyyymmdd = Com06.Com06_99toDD(PI_SimeYmd)
                     tmpTorihiki_Smdd_yymdForDisplay = _
-                        SqlFormatter.ToYMDFormat(tmpIsetteiYyyyymmdd, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        Com06.ToYMDFormat(tmpIsetteiYyyyymmdd, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                     ' Compared as strings, which follows date order for equal-length yyyymmdd
                     ' values. A date equal to the last closed date is rejected too.
@@ -451,7 +451,7 @@ AddTo_Fin:
                         ' The message goes to PO_WrnMsg, not PO_ErrMsg; the caller stores it as
                         ' the row error.
                         PO_WrnMsg = "支払締日は" & tmpTorihiki_Smdd_yymdForDisplay & _
-                            "となりますが、" & SqlFormatter.ToYMDFormat(tmpSirsk_Smdd_yymd, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & _
+                            "となりますが、" & Com06.ToYMDFormat(tmpSirsk_Smdd_yymd, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & _
                             "の支払締切済みのため、登録できません。"
                         CheckSeiqSimeZumi = -100        '　　　　　　　　以前＝締切済なので入力不可
                         Exit Function       'Return値=警告
@@ -477,7 +477,7 @@ AddTo_Fin:
     '返り値:     0=正常、=0以外 エラー
     '           PO_ErrMsg = エラーメッセージ
     '*********************************************************************************
-    Private Function InsertSirDataFromList(ByRef PI_frmSyori As ProgressForm, _
+    Private Function InsertSirDataFromList(ByRef PI_frmSyori As FRM_COM09_001, _
             ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
         'Return値の初期値をセット
         InsertSirDataFromList = -255
@@ -487,7 +487,7 @@ AddTo_Fin:
             PO_SaiWrnMsg = ""
 
             '今回の処理時刻として、サーバーの時刻を取得する
-            Dim tmpRunDateTimeSec As String = AppGlobals.gcnnMain.GetSvrTime(False)
+            Dim tmpRunDateTimeSec As String = FK01.gcnnMain.GetSvrTime(False)
             Dim ret As Integer
 
             PI_frmSyori.ShowProgress(2, 0, _purchaseHeaderList.Count)
@@ -575,7 +575,7 @@ AddTo_Fin:
         Next
 
         ' Non-credit slips put the whole amount on the credit side.
-        If PI_HdStruct.GENKAKE_FL = Definitions.genmGenKakeFl.Kake Then
+        If PI_HdStruct.GENKAKE_FL = FKDef.genmGenKakeFl.Kake Then
             If SyokeihiCnt = 0 Then
                 '諸経費の明細なし
                 PO_KaikIkkatuzei = PI_Ikkatuzei

@@ -55,10 +55,10 @@ Module ImportDataMapper
         ' transaction, lot-check and delete failures and exceptions.
         DataDeleteSir = -255
         Dim intRet As Integer
-        Dim SqlTran As CommonDefs.Com01Err
+        Dim SqlTran As Com01Def.Com01Err
         Dim SvrTime As String
         Dim blnTran As Boolean = False
-        Dim frmMsg As ProgressForm = Nothing
+        Dim frmMsg As FRM_COM09_001 = Nothing
         Dim dstChk As DataSet = Nothing
 
         Dim selSQL As String
@@ -71,12 +71,12 @@ Module ImportDataMapper
             ' The error list is emptied per run. The first lot error ends the run, so the log
             ' holds at most one entry.
             m_ImpErrLst.Clear()
-            frmMsg = New ProgressForm(PI_OwnerForm, True, New String() {"削除データの読み込み", "仕入データの削除"})
+            frmMsg = New FRM_COM09_001(PI_OwnerForm, True, New String() {"削除データの読み込み", "仕入データの削除"})
             frmMsg.ShowProgress(0, 0, 2)
 
             ' Server time is read once, so every slip deleted in this run is passed the same
             ' timestamp.
-            SvrTime = AppGlobals.gcnnMain.GetSvrTime(False)
+            SvrTime = FK01.gcnnMain.GetSvrTime(False)
 
             Dim lstSirHd As New List(Of PurchaseClasses.PurchaseHeader)
 
@@ -106,7 +106,7 @@ Module ImportDataMapper
 
 
             'トランザクション開始
-            SqlTran = AppGlobals.gcnnMain.BeginTrans
+            SqlTran = FK01.gcnnMain.BeginTrans
             ' A failed start leaves blnTran False, so Finally does not try a rollback.
             If SqlTran <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -124,21 +124,21 @@ Module ImportDataMapper
             For i = 0 To lstSirHd.Count - 1
 
                 ' The closed-period check runs only when gunySIHAKYOKA_KBN is 0.
-                If AppGlobals.gunySIHAKYOKA_KBN = 0 Then
+                If FK01.gunySIHAKYOKA_KBN = 0 Then
                     Dim strSimeYmd As String
                     Dim strShaSimYmd As String
 
                     ' 支払先マスタチェック
-                    intRet = ItemSearch.FK02_Search_Sihsk(lstSirHd(i).SIHSK_CD, False, ItemSearch.UsageFilter.SiyoAll, "", 0, 0)
+                    intRet = FK02.FK02_Search_Sihsk(lstSirHd(i).SIHSK_CD, False, FK02.UsageFilter.SiyoAll, "", 0, 0)
                     ' Only result 0 is checked. Any other search result skips the check and the
                     ' slip is still deleted.
                     Select Case intRet
                         Case 0
                             strSimeYmd = ""
-                            strSimeYmd = SqlFormatter.Com06_99toDD(lstSirHd(i).SIME_YMD)
-                            If ItemSearch.gusrFK02_Sihsk.SHA_SIM_YMD <> "" Then
+                            strSimeYmd = Com06.Com06_99toDD(lstSirHd(i).SIME_YMD)
+                            If FK02.gusrFK02_Sihsk.SHA_SIM_YMD <> "" Then
 
-                                strShaSimYmd = SqlFormatter.Com06_99toDD(ItemSearch.gusrFK02_Sihsk.SHA_SIM_YMD)
+                                strShaSimYmd = Com06.Com06_99toDD(FK02.gusrFK02_Sihsk.SHA_SIM_YMD)
 
                                 ' Both values are compared as strings. An equal date also blocks,
                                 ' so a slip closing on the closed date itself is refused.
@@ -146,7 +146,7 @@ Module ImportDataMapper
                                     ' Exiting here rolls back the slips already deleted earlier in
                                     ' this loop.
                                     DataDeleteSir = -200
-                                    PO_ErrMsg = lstSirHd(i).SIRSK_RM.Trim & " [" & lstSirHd(i).SIRSK_CD & "]　は " & SqlFormatter.Com06_DayFmt(strShaSimYmd) & " で支払締切済みです。" & vbNewLine & "支払締切日が " & SqlFormatter.Com06_DayFmt(strSimeYmd) & " の伝票は削除できません"
+                                    PO_ErrMsg = lstSirHd(i).SIRSK_RM.Trim & " [" & lstSirHd(i).SIRSK_CD & "]　は " & Com06.Com06_DayFmt(strShaSimYmd) & " で支払締切済みです。" & vbNewLine & "支払締切日が " & Com06.Com06_DayFmt(strSimeYmd) & " の伝票は削除できません"
                                     Exit Function
                                 End If
                             End If
@@ -161,13 +161,13 @@ Module ImportDataMapper
                             selSQL = MakeSqlLot_Siyo_Check(lstSirHd(i).DATA_NO.ToString, lstSirHd(i).Bd(j).MEI_SEQ.ToString, _
                                          lstSirHd(i).Bd(j).LOT_RENBAN.ToString, PO_ErrMsg)
                             dstChk = New DataSet
-                            SqlTran = AppGlobals.gcnnMain.ExecuteAdapter(selSQL, dstChk, "")
+                            SqlTran = FK01.gcnnMain.ExecuteAdapter(selSQL, dstChk, "")
                             ' Inv lets the line pass. Ok means the query found another use of the
                             ' lot and blocks the deletion.
                             Select Case SqlTran
-                                Case CommonDefs.Com01Err.Inv
+                                Case Com01Def.Com01Err.Inv
 
-                                Case CommonDefs.Com01Err.Ok
+                                Case Com01Def.Com01Err.Ok
                                     SlipImportHelpers.AddToImpDataErrLst_Delete(m_ImpErrLst, "仕入伝票番号:" & lstSirHd(i).DEN_NO, _
                                                            "この伝票で登録しているロットは使用済みのため伝票を削除できません。")
                                     If SlipImportHelpers.MakeErrLogFile_Delete(m_ImpErrLst, PI_ErrLogFullPath) <> 0 Then
@@ -218,7 +218,7 @@ Module ImportDataMapper
             lstSirHd.Clear()
 
             '削除処理が全て正常終了したら、コミットする
-            Call AppGlobals.gcnnMain.Commit()
+            Call FK01.gcnnMain.Commit()
             ' Cleared only after Commit returns. If Commit throws, Finally still attempts a
             ' rollback.
             blnTran = False
@@ -236,7 +236,7 @@ Module ImportDataMapper
 
             If blnTran Then
                 'ロールバック
-                Call AppGlobals.gcnnMain.RollBack()
+                Call FK01.gcnnMain.RollBack()
                 blnTran = False
             End If
 
@@ -281,7 +281,7 @@ Module ImportDataMapper
         strSQL.AppendLine("      DATA_NO = " & PI_SirDataNo & ") ")
         strSQL.AppendLine(" AND ")
         ' Single quotes are doubled so the company code stays one string literal.
-        strSQL.AppendLine(" KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+        strSQL.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
 
 
         MakeSqlLot_Siyo_Check = strSQL.ToString  '作成したSQLを返す

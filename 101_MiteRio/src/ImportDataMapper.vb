@@ -104,7 +104,7 @@ Partial Module ImportDataMapper
                         ' DEN_NO is set only when slips are numbered by input. Otherwise no tag or
                         ' text is set, and the entry is added only if labelText is non-empty after
                         ' Initialize.
-                        If g_Saiban.SaibanHou_Sir = Definitions.genmSaibanHou.Nyuryoku Then
+                        If g_Saiban.SaibanHou_Sir = FKDef.genmSaibanHou.Nyuryoku Then
                             OneKoumoku.labelTag = "DEN_NO"            '項目タグ（DBＴＢＬ名と同じ）
                             OneKoumoku.labelText = "伝票No"           '項目名称
                             OneKoumoku.isHdCol = True
@@ -215,12 +215,12 @@ Partial Module ImportDataMapper
                         ' The item is always added to the list and is only hidden when
                         ' foreign-country use is not permitted. The same rule applies to the other
                         ' items that check gunyGAIKOKU_RIYO.
-                        OneKoumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)       '項目表示フラグ
+                        OneKoumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)       '項目表示フラグ
                     Case 15
                         OneKoumoku.labelTag = "ADR4"               '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "直送先住所４"             '項目名称
                         OneKoumoku.colType = enmColType.str             '項目チェック方法
-                        OneKoumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)       '項目表示フラグ
+                        OneKoumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)       '項目表示フラグ
                     Case 16
                         OneKoumoku.labelTag = "TELNO"               '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "電話番号"             '項目名称
@@ -264,18 +264,18 @@ Partial Module ImportDataMapper
                         OneKoumoku.labelTag = "TUKA_CD"           '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "通貨コード"           '項目名称
                         OneKoumoku.colType = enmColType.str             '項目チェック方法
-                        OneKoumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)       '項目表示フラグ
+                        OneKoumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)       '項目表示フラグ
                     Case 36
                         OneKoumoku.labelTag = "RATE"           '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "レート"           '項目名称
                         OneKoumoku.colType = enmColType.dec             '項目チェック方法
-                        OneKoumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)       '項目表示フラグ
+                        OneKoumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)       '項目表示フラグ
 
                     Case 37
                         OneKoumoku.labelTag = "SHIP_VIA"           '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "Ship Via"           '項目名称
                         OneKoumoku.colType = enmColType.str             '項目チェック方法
-                        OneKoumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)       '項目表示フラグ
+                        OneKoumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)       '項目表示フラグ
 
                     ' These numbers are empty grid slots. They advance cnt without adding an
                     ' entry, so every later item keeps its grid position. Any number missing from
@@ -319,7 +319,7 @@ Partial Module ImportDataMapper
                         OneKoumoku.labelTag = "KIKAKU"              '項目タグ（DBＴＢＬ名と同じ）
                         ' The label text comes from the configured title. If that title is empty,
                         ' the item is not added.
-                        OneKoumoku.labelText = AppGlobals.gstrKIKAKU_TITLE           '項目名称
+                        OneKoumoku.labelText = FK01.gstrKIKAKU_TITLE           '項目名称
                         OneKoumoku.colType = enmColType.str           '項目チェック方法
                     Case 3
                         OneKoumoku.labelTag = "TANI_NM"              '項目タグ（DBＴＢＬ名と同じ）
@@ -364,12 +364,12 @@ Partial Module ImportDataMapper
                         OneKoumoku.labelTag = "GAI_TANKA"              '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "外貨単価"           '項目名称
                         OneKoumoku.colType = enmColType.dec           '項目チェック方法
-                        OneKoumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)       '項目表示フラグ
+                        OneKoumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)       '項目表示フラグ
                     Case 19
                         OneKoumoku.labelTag = "GAI_KIN"              '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "外貨金額"           '項目名称
                         OneKoumoku.colType = enmColType.dec           '項目チェック方法
-                        OneKoumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)       '項目表示フラグ
+                        OneKoumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)       '項目表示フラグ
                     Case 20
                         OneKoumoku.labelTag = "BIKOU"              '項目タグ（DBＴＢＬ名と同じ）
                         OneKoumoku.labelText = "備考１"           '項目名称
@@ -445,7 +445,7 @@ Partial Module ImportDataMapper
         Dim blnTransStart As Boolean = False                    'トランザクション開始フラグ(True=トランザクション開始された)
 
         ' The Finally block closes the progress form whichever way the import ends.
-        Dim frmPrg As ProgressForm
+        Dim frmPrg As FRM_COM09_001
         Dim StreamW As System.IO.StreamWriter
 
         frmPrg = Nothing
@@ -481,16 +481,16 @@ Partial Module ImportDataMapper
             g_sHinSyuCd_Zei = ""
             ' A result of 0 means the tax item was found. A negative result aborts with -255. A
             ' positive result leaves g_sHinSyuCd_Zei empty and the import continues.
-            cnt = ItemSearch.FK02_Search_Hin(AppGlobals.gunyZEI_CD, False, ItemSearch.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            cnt = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If cnt = 0 Then
-                g_sHinSyuCd_Zei = ItemSearch.gusrFK02_Hin.HIN_SYU_CD_SIR
+                g_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_SIR
             ElseIf cnt < 0 Then
                 Exit Try
             End If
 
             '伝区コンボ、伝区配列の作成
             Dim strKaikeiFl As String = "1"
-            cnt = DenkuLookup.FK07_SetDenkuLst(strKaikeiFl, g_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
+            cnt = FK07.FK07_SetDenkuLst(strKaikeiFl, g_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
 
             '戻り値が成功以外の場合エラー終了
             If cnt <> 0 Then
@@ -513,7 +513,7 @@ Partial Module ImportDataMapper
             Next cnt
             'インポートファイルの全行を読込み配列にセットする
             'プログレスバーフォームの作成
-            frmPrg = New ProgressForm(
+            frmPrg = New FRM_COM09_001(
                             PI_OwnerForm,
                             True,
                             New String() {"インポートファイルの読み込み",
@@ -666,7 +666,7 @@ Partial Module ImportDataMapper
             End Select
 
             'トランザクション開始
-            If AppGlobals.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> 0 Then
                 'トランザクション開始失敗
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
@@ -680,7 +680,7 @@ Partial Module ImportDataMapper
             Select Case cnt
                 Case 0
                     'トランザクションコミット
-                    AppGlobals.gcnnMain.Commit()
+                    FK01.gcnnMain.Commit()
                     ' Cleared right after Commit so the Finally block does not roll back committed
                     ' data.
                     blnTransStart = False
@@ -727,7 +727,7 @@ Partial Module ImportDataMapper
             ' without a commit ends in a rollback.
             If blnTransStart = True Then
                 'トランザクション再セット
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnTransStart = False
             End If
             'プログレスバーフォームのクローズ

@@ -44,12 +44,12 @@ Public Class ImportNoticeForm
         Try
             ' The section is Me.Name ("FRM_C22_004" from the designer), so renaming the form loses
             ' the saved position. The non-empty check keeps CInt off a blank value.
-            If (IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop_M", KeyVal) = 0 And KeyVal <> "") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop_M", KeyVal) = 0 And KeyVal <> "") Then
                 ' A non-numeric value throws here, which skips the Left restore and the
                 ' foreign-currency hiding below, so both notices stay visible.
                 Me.Top = CInt(KeyVal)
             End If
-            If (IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft_M", KeyVal) = 0 And KeyVal <> "") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft_M", KeyVal) = 0 And KeyVal <> "") Then
                 Me.Left = CInt(KeyVal)
             End If
 
@@ -80,9 +80,9 @@ Public Class ImportNoticeForm
     ''' </summary>
     Private Sub FRM_C22_003_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         '　画面位置をiniファイルへ保管
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop_M", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop_M", CStr(Me.Top))
         ' Saved on every close and read back by Load under the same section and keys.
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft_M", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft_M", CStr(Me.Left))
     End Sub
 #End Region
 

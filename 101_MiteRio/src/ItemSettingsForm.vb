@@ -28,10 +28,10 @@ Public Class ItemSettingsForm
             ' The position is restored only when the read returns 0 and the value is
             ' non-empty. It takes effect because StartPosition is Manual. The ini section is
             ' Me.Name, which the designer sets to "FRM_C22_002".
-            If (Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0) And (strBuf <> "") Then
+            If (Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0) And (strBuf <> "") Then
                 Me.Top = CInt(strBuf)
             End If
-            If (Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0) And (strBuf <> "") Then
+            If (Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0) And (strBuf <> "") Then
                 Me.Left = CInt(strBuf)
             End If
 
@@ -160,8 +160,8 @@ Public Class ItemSettingsForm
 
             If SlipImportHelpers.GetKoumoku(strErrMsg) <> 0 Then Exit Sub
 
-            Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
             Me.DialogResult = DialogResult.OK
             Me.Close()
@@ -184,8 +184,8 @@ Public Class ItemSettingsForm
     ''' </summary>
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
 
-        Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         Me.Close()
 

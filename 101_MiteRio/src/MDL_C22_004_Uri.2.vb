@@ -1,7 +1,7 @@
 Partial Module MDL_C22_004_Uri
 
 #Region "    [ImportDataToList]"
-    Private Function ReadImportDataToList(ByRef PI_frmSyori As ProgressForm,
+    Private Function ReadImportDataToList(ByRef PI_frmSyori As FRM_COM09_001,
                                       ByRef PO_sLineArray() As String,
                                       ByVal PI_Separator As Char,
                                       ByVal PI_FullPath As String,

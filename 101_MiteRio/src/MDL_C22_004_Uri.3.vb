@@ -39,7 +39,7 @@ Partial Module MDL_C22_004_Uri
                     PO_newRow("DEN_NO") = PI_sImpCol.Trim
                     ' Under any other numbering method the slip number is stored without any
                     ' check, an empty one included.
-                    If g_Saiban.SaibanHou_Uri = Definitions.genmSaibanHou.Nyuryoku Then
+                    If g_Saiban.SaibanHou_Uri = FKDef.genmSaibanHou.Nyuryoku Then
                         '採番方法が伝票毎入力可の場合のみ
                         '入力された伝票NOをチェック
 
@@ -242,7 +242,7 @@ Partial Module MDL_C22_004_Uri
 
                     '===得意先ここまで
 
-                    If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso g_TokskLst(CInt(PO_newRow("TokskLstIdx"))).TokskMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                    If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso g_TokskLst(CInt(PO_newRow("TokskLstIdx"))).TokskMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "得意先の使用区分が「使用する」ではありません。")
                         PO_blnErrFlg = True
                     End If
@@ -312,7 +312,7 @@ Partial Module MDL_C22_004_Uri
                     iTanLstIdx = -1
 
                     '===営業担当ここまで
-                    If CInt(PO_newRow("TanLstIdx")) >= 0 AndAlso g_TanLst(CInt(PO_newRow("TanLstIdx"))).TanMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                    If CInt(PO_newRow("TanLstIdx")) >= 0 AndAlso g_TanLst(CInt(PO_newRow("TanLstIdx"))).TanMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "担当者の使用区分が「使用する」ではありません。")
                         PO_blnErrFlg = True
                     End If
@@ -356,7 +356,7 @@ Partial Module MDL_C22_004_Uri
                     iNounyuLstIdx = -1
 
                     '===納入先ここまで
-                    If CInt(PO_newRow("NounyuLstIdx")) >= 0 AndAlso g_NounyuLst(CInt(PO_newRow("NounyuLstIdx"))).NounyuMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                    If CInt(PO_newRow("NounyuLstIdx")) >= 0 AndAlso g_NounyuLst(CInt(PO_newRow("NounyuLstIdx"))).NounyuMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "納入先の使用区分が「使用する」ではありません。")
                         PO_blnErrFlg = True
                     End If
@@ -591,7 +591,7 @@ Partial Module MDL_C22_004_Uri
                     Else
                         ' -1 means the code is not in g_DenkuAll. The code is then cleared so the
                         ' row never holds an unknown division code.
-                        iDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(g_DenkuAll, PO_newRow("DENKU_CD").ToString)
+                        iDenkuIdx = FK07.FK07_GetDenkuIdx(g_DenkuAll, PO_newRow("DENKU_CD").ToString)
                         If iDenkuIdx = -1 Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "伝区コードが不正です。")
                             PO_newRow("DENKU_CD") = ""
@@ -632,7 +632,7 @@ Partial Module MDL_C22_004_Uri
                     iSoukoLstIdx = -1
 
                     '===倉庫ここまで
-                    If CInt(PO_newRow("SoukoLstIdx")) >= 0 AndAlso g_SoukoLst(CInt(PO_newRow("SoukoLstIdx"))).SoukoMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                    If CInt(PO_newRow("SoukoLstIdx")) >= 0 AndAlso g_SoukoLst(CInt(PO_newRow("SoukoLstIdx"))).SoukoMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "倉庫の使用区分が「使用する」ではありません。")
                         PO_blnErrFlg = True
                     End If
@@ -668,7 +668,7 @@ Partial Module MDL_C22_004_Uri
                     iHinLstIdx = -1
 
                     '===商品ここまで
-                    If CInt(PO_newRow("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.SIYO_KBN <> Definitions.genmSiyoKbn.SiyoOn Then
+                    If CInt(PO_newRow("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.SIYO_KBN <> FKDef.genmSiyoKbn.SiyoOn Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "商品の使用区分が「使用する」ではありません。")
                         PO_blnErrFlg = True
                     End If
@@ -685,7 +685,7 @@ Partial Module MDL_C22_004_Uri
                     If Com06_StrCut(PO_newRow("KIKAKU"), 40, "L", False) <> PO_newRow("KIKAKU") Then
                         ' The label comes from gstrKIKAKU_TITLE, so the message uses the
                         ' configured caption for this field.
-                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, AppGlobals.gstrKIKAKU_TITLE & "が" & CStr(40) & "バイトを超えています。")
+                        AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, FK01.gstrKIKAKU_TITLE & "が" & CStr(40) & "バイトを超えています。")
                         PO_blnErrFlg = True
                     End If
 
@@ -738,7 +738,7 @@ Partial Module MDL_C22_004_Uri
                     '===課税区分ここまで
                     If CInt(PO_newRow("KazeiLstIdx")) >= 0 AndAlso
                         g_KazeiLst(CInt(PO_newRow("KazeiLstIdx"))).KazeiMst.SIYO_KBN <>
-                        Definitions.genmSiyoKbn.SiyoOn Then
+                        FKDef.genmSiyoKbn.SiyoOn Then
 
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "課税区分の使用区分が「使用する」ではありません。")
                         PO_blnErrFlg = True

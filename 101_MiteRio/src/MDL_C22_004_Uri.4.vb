@@ -335,7 +335,7 @@ Partial Module MDL_C22_004_Uri
             If CInt(PO_newRow("HinLstIdx")) >= 0 Then
                 ' An imported lot number is discarded unless the product is lot-managed. Rows with
                 ' an unmatched product keep it.
-                If g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.LOT_FL <> Definitions.genmLotFl.Lot Then PO_newRow("LOT_NO") = ""
+                If g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.LOT_FL <> FKDef.genmLotFl.Lot Then PO_newRow("LOT_NO") = ""
             End If
 
             If Not IsKoumokuSelected("KAZEI_CD") Then

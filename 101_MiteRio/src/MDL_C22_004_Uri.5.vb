@@ -28,7 +28,7 @@ Partial Module MDL_C22_004_Uri
         Try
             ' Manual numbering needs the DEN_NO column selected and a non-blank value on every
             ' row.
-            If g_Saiban.SaibanHou_Uri = Definitions.genmSaibanHou.Nyuryoku Then
+            If g_Saiban.SaibanHou_Uri = FKDef.genmSaibanHou.Nyuryoku Then
                 If IsKoumokuSelected("DEN_NO") = False Then
                     ' 伝票Noが選択されていない場合
                     AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "採番方法＝手入力の場合、インポート項目に伝票Noを指定してください。")
@@ -75,22 +75,22 @@ Partial Module MDL_C22_004_Uri
 
             ' Each cash/credit flag allows only its own 5xx family plus the 590/591 summary codes;
             ' a flag value outside these three cases skips this check.
-            Select Case CType(PO_newRow("GENKAKE_FL"), Definitions.genmGenKakeFl)
-                Case Definitions.genmGenKakeFl.Kake
+            Select Case CType(PO_newRow("GENKAKE_FL"), FKDef.genmGenKakeFl)
+                Case FKDef.genmGenKakeFl.Kake
                     Select Case PO_newRow("DENKU_CD").ToString()
                         Case "510", "512", "513", "511", "590", "591"
                         Case Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現掛区分が【掛】のため、伝区コード【" & PO_newRow("DENKU_CD").ToString() & "】は指定できません。")
                             PO_blnErrFlg = True
                     End Select
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     Select Case PO_newRow("DENKU_CD").ToString()
                         Case "520", "522", "523", "521", "590", "591"
                         Case Else
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "現掛区分が【現金】のため、伝区コード【" & PO_newRow("DENKU_CD").ToString() & "】は指定できません。")
                             PO_blnErrFlg = True
                     End Select
-                Case Definitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     Select Case PO_newRow("DENKU_CD").ToString()
                         Case "530", "532", "533", "531", "590", "591"
                         Case Else
@@ -125,7 +125,7 @@ Partial Module MDL_C22_004_Uri
 
 
             If CInt(PO_newRow("HinLstIdx")) >= 0 Then
-                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.LOT_FL = Definitions.genmLotFl.Lot Then
+                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.LOT_FL = FKDef.genmLotFl.Lot Then
                     '---------------------------------------------------------------------------------
                     ' LOTNo
                     '---------------------------------------------------------------------------------
@@ -235,7 +235,7 @@ LOT_CHK_END:
                     If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
                         ' The replacement happens after the ZEIBUN and start-date checks, so those
                         ' checks apply to the imported code, not to gunyHIKZI_URI_CD.
-                        If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.TAX_PROC_FL = Definitions.genmTaxProcFl.Nasi Then
+                        If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi Then
                             PO_newRow("KAZEI_CD") = gunyHIKZI_URI_CD
                         End If
                     End If
@@ -250,7 +250,7 @@ LOT_CHK_END:
             Select Case PO_newRow("DENKU_CD").ToString()
                 Case "510", "511", "520", "521", "530", "531"
                     If CInt(PO_newRow("HinLstIdx")) >= 0 Then
-                        If g_HinLst(PO_newRow("HinLstIdx")).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need Then
+                        If g_HinLst(PO_newRow("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
                             If PO_newRow("SOUKO_CD").ToString() = "" Then
                                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "在庫管理要の商品は倉庫の指定が必須です。")
                                 PO_blnErrFlg = True
@@ -312,7 +312,7 @@ LOT_CHK_END:
 
     End Function
 
-    Private Function MakeUriLst(ByRef PI_frmSyori As ProgressForm,
+    Private Function MakeUriLst(ByRef PI_frmSyori As FRM_COM09_001,
                                  ByRef PO_sLineArray() As String,
                                  ByVal PI_IsIncludeHeader As Boolean,
                                  ByRef PO_ErrMsg As String

@@ -41,7 +41,7 @@ Partial Module MDL_C22_004_Uri
             ' A negative HinLstIdx means the product was not found in g_HinLst. In that case
             ' SOUKO_CD and TANI_JUR keep their initialised values.
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then  '商品マスタに存在し
-                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need Then
+                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
                     '在庫要否＝要の場合は倉庫コードをセット
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim    '倉庫コード
                 Else
@@ -98,19 +98,19 @@ Partial Module MDL_C22_004_Uri
                             If PO_BdStruct.CASE_SUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.CASE_SUR, wTANKA_KETA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.CASE_SUR, wTANKA_KETA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Case "K"
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, wTANKA_KETA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, wTANKA_KETA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Case Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, wTANKA_KETA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, wTANKA_KETA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                     End Select
                 Else
@@ -130,9 +130,9 @@ Partial Module MDL_C22_004_Uri
                     ' while the amount is converted separately from GAI_KIN. As a result, TANKA
                     ' times the quantity need not equal KIN. For example, GAI_KIN 10 at RATE
                     ' 150.25 gives 1502.5, which KNG_HSU_FL rounds to 1502 or 1503 yen.
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
                     '金額
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
                 End If
             Else
                 ' In yen, a selected TANKA column is taken as imported. Otherwise the unit price
@@ -146,27 +146,27 @@ Partial Module MDL_C22_004_Uri
                             If PO_BdStruct.CASE_SUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.CASE_SUR, _
-                                                                               AppGlobals.gKetaTANKA_SYOSU_DISP, _
-                                                                               RoundingUtil.Com07_RoundKbn.UpDown, _
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.CASE_SUR, _
+                                                                               FK01.gKetaTANKA_SYOSU_DISP, _
+                                                                               Com07.Com07_RoundKbn.UpDown, _
                                                                                False)
                             End If
                         Case "K"
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, _
-                                                                               AppGlobals.gKetaTANKA_SYOSU_DISP, _
-                                                                               RoundingUtil.Com07_RoundKbn.UpDown, _
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, _
+                                                                               FK01.gKetaTANKA_SYOSU_DISP, _
+                                                                               Com07.Com07_RoundKbn.UpDown, _
                                                                                False)
                             End If
                         Case Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, _
-                                                                               AppGlobals.gKetaTANKA_SYOSU_DISP, _
-                                                                               RoundingUtil.Com07_RoundKbn.UpDown, _
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, _
+                                                                               FK01.gKetaTANKA_SYOSU_DISP, _
+                                                                               Com07.Com07_RoundKbn.UpDown, _
                                                                                False)
                             End If
                     End Select
@@ -190,7 +190,7 @@ Partial Module MDL_C22_004_Uri
             w_DenYMD = PO_HdStruct.DEN_YMD
             ' The rate is looked up for the header's slip date, so DEN_YMD must be set on the
             ' header before this call.
-            PO_BdStruct.ZEIRIT = TaxRateModule.FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, w_DenYMD)
+            PO_BdStruct.ZEIRIT = MDL_FK14.FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, w_DenYMD)
             ' Tax is computed from the final KIN, so every amount step above must come before this
             ' one. ZEIOFF and ZEI are filled from the result.
             If AutoCalc_LineZei(PO_BdStruct.KIN, _
@@ -209,7 +209,7 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.IKKATUZEI = 0
 
             '入力者設定
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示データ設定
             PO_BdStruct.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
@@ -308,19 +308,19 @@ Partial Module MDL_C22_004_Uri
                             If PO_BdStruct.CASE_SUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.CASE_SUR, wTANKA_KETA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.CASE_SUR, wTANKA_KETA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Case "K"
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, wTANKA_KETA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.JUR, wTANKA_KETA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                         Case Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.GAI_TANKA = 0
                             Else
-                                PO_BdStruct.GAI_TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, wTANKA_KETA, RoundingUtil.Com07_RoundKbn.UpDown, False)
+                                PO_BdStruct.GAI_TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("GAI_KIN")) / PO_BdStruct.SUR, wTANKA_KETA, Com07.Com07_RoundKbn.UpDown, False)
                             End If
                     End Select
                 Else
@@ -336,9 +336,9 @@ Partial Module MDL_C22_004_Uri
                 Else
                     ' The unit price comes from the rounded GAI_TANKA, and the amount is rounded
                     ' to whole yen from GAI_KIN.
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, AppGlobals.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, FK01.gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)
                     '金額
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
                 End If
             Else
                 ' In yen, a zero KIN with no selected TANKA column gives a unit price of 0.
@@ -350,27 +350,27 @@ Partial Module MDL_C22_004_Uri
                             If PO_BdStruct.CASE_SUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.CASE_SUR, _
-                                                                               AppGlobals.gKetaTANKA_SYOSU_DISP, _
-                                                                               RoundingUtil.Com07_RoundKbn.UpDown, _
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.CASE_SUR, _
+                                                                               FK01.gKetaTANKA_SYOSU_DISP, _
+                                                                               Com07.Com07_RoundKbn.UpDown, _
                                                                                False)
                             End If
                         Case "K"
                             If PO_BdStruct.JUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, _
-                                                                               AppGlobals.gKetaTANKA_SYOSU_DISP, _
-                                                                               RoundingUtil.Com07_RoundKbn.UpDown, _
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, _
+                                                                               FK01.gKetaTANKA_SYOSU_DISP, _
+                                                                               Com07.Com07_RoundKbn.UpDown, _
                                                                                False)
                             End If
                         Case Else
                             If PO_BdStruct.SUR = 0 Then
                                 PO_BdStruct.TANKA = 0
                             Else
-                                PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, _
-                                                                               AppGlobals.gKetaTANKA_SYOSU_DISP, _
-                                                                               RoundingUtil.Com07_RoundKbn.UpDown, _
+                                PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, _
+                                                                               FK01.gKetaTANKA_SYOSU_DISP, _
+                                                                               Com07.Com07_RoundKbn.UpDown, _
                                                                                False)
                             End If
                     End Select
@@ -390,7 +390,7 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.KAZEI_CD = PO_ImpData("KAZEI_CD").ToString
             w_DenYMD = PO_HdStruct.DEN_YMD
             ' The rate depends on the header DEN_YMD, which must already be set.
-            PO_BdStruct.ZEIRIT = TaxRateModule.FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, w_DenYMD)
+            PO_BdStruct.ZEIRIT = MDL_FK14.FK14_GetZeirit(g_KazeiAll, PO_BdStruct.KAZEI_CD, w_DenYMD)
             ' On failure the row is logged by RowIdxInTxtFile, and the line is still completed.
             If AutoCalc_LineZei(PO_BdStruct.KIN, _
                                 PO_HdStruct.TAX_PROC_FL, _
@@ -406,7 +406,7 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.IKKATUZEI = 0
 
             '入力者設定
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示データ設定
             PO_BdStruct.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
@@ -499,7 +499,7 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.GEN_ZEIOFF_MOTO = 0
 
             '入力者設定
-            PO_BdStruct.INPMAN = AppGlobals.gstrInpMan
+            PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示データ設定
             PO_BdStruct.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add

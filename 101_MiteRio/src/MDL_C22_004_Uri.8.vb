@@ -162,13 +162,13 @@ NEXT_FOR:
                             .MEI_SEQ = PI_MaxBodySeq
                             .LINE_NO = iLineNo
                             .DENKU_CD = sHinSyuCd_Zei
-                            .HIN_CD = AppGlobals.gunyZEI_CD
+                            .HIN_CD = FK01.gunyZEI_CD
                             .HIN_NM1 = "消費税"
                             .HIN_SYU_CD = SlipImportHelpers.g_sHinSyuCd_Zei
                             .KAZEI_CD = TotalByZeiritArray(ii).KAZEI_CD
                             .ZEIRIT = TotalByZeiritArray(ii).ZEIRIT
                             .IKKATUZEI = TotalByZeiritArray(ii).IKKATUZEI
-                            .INPMAN = AppGlobals.gstrInpMan
+                            .INPMAN = FK01.gstrInpMan
                             .KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
                         End With
                         PO_HdStruct.Bd.Add(BodyStruct)
@@ -389,13 +389,13 @@ EndPosition:
             If Trim(PI_Toksk.SEIQ_KAKUTEI_YMD) <> "" Then
                 Dim sKakuteiYmd As String = Com06_99toDD(PI_Toksk.SEIQ_KAKUTEI_YMD)
                 Dim sSimeYmd As String = Com06_99toDD(PI_SimeYmd)
-                Dim sSimeYmdFmt As String = SqlFormatter.ToYMDFormat(sSimeYmd, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                Dim sSimeYmdFmt As String = Com06.ToYMDFormat(sSimeYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 ' Both dates are compared as strings, so they must share the same fixed-width
                 ' digit form for the order to match the calendar. A closing date equal to the
                 ' confirm date counts as confirmed.
                 If sKakuteiYmd >= sSimeYmd Then
                     PO_WrnMsg = "請求締日は" & sSimeYmdFmt & "となりますが、" _
-                              & SqlFormatter.ToYMDFormat(sKakuteiYmd, SqlFormatter.FORMAT_DATE_TYPE.SLASH_YMD) _
+                              & Com06.ToYMDFormat(sKakuteiYmd, Com06.FORMAT_DATE_TYPE.SLASH_YMD) _
                               & "の請求確定済みのため、登録できません。"
                     RtnInfo = -100
                     GoTo EndPosition
@@ -423,7 +423,7 @@ EndPosition:
     '　　　：O PO_SaiWrnMsg     ：警告メッセージ
     '　戻値：  0:正常終了　<0:FW　>0:アプリ
     '==============================================================================
-    Private Function InsertUriDataFromList(ByRef PI_frmSyori As ProgressForm _
+    Private Function InsertUriDataFromList(ByRef PI_frmSyori As FRM_COM09_001 _
                     , ByRef PO_ErrMsg As String _
                     , ByRef PO_SaiWrnMsg As String _
                     ) As Integer
@@ -506,7 +506,7 @@ EndTry:
         Dim sSvrTime As String
         Dim boolSqlTran As Boolean = False
 
-        Dim frmSyori As ProgressForm = Nothing
+        Dim frmSyori As FRM_COM09_001 = Nothing
         Dim dbsRet As DataSet = Nothing
         Dim sSeqsk_SimeYmd As String = "", sSeqsk_KakuteiYmd As String = ""
 
@@ -519,7 +519,7 @@ EndTry:
             m_ImpErrLst.Clear()
 
             '進捗画面の表示
-            frmSyori = New ProgressForm(PI_OwnerForm, True, New String() {"削除データの読み込み", "売上データの削除"})
+            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {"削除データの読み込み", "売上データの削除"})
             frmSyori.ShowProgress(0, 0, 2)
 
             sSvrTime = gcnnMain.GetSvrTime(False)
@@ -557,7 +557,7 @@ EndTry:
             For i As Integer = 0 To UriDelLst.Count - 1
 
                 '請求先を取得
-                iRet = FK02_Search_Seqsk(UriDelLst(i).SEQSK_CD, False, ItemSearch.UsageFilter.SiyoAll, "", 0, 0)
+                iRet = FK02_Search_Seqsk(UriDelLst(i).SEQSK_CD, False, FK02.UsageFilter.SiyoAll, "", 0, 0)
                 ' When the customer lookup fails, the confirm check is skipped and the slip is
                 ' still deleted. gusrFK02_Seqsk holds the result of this lookup.
                 If iRet = 0 Then

@@ -114,7 +114,7 @@ Partial Module MDL_C22_004_Uri
                     Case 0
                         ' DEN_NO is a column only when SaibanHou_Uri is Nyuryoku. Otherwise index
                         ' 0 sets no label text and is not added.
-                        If g_Saiban.SaibanHou_Uri = Definitions.genmSaibanHou.Nyuryoku Then
+                        If g_Saiban.SaibanHou_Uri = FKDef.genmSaibanHou.Nyuryoku Then
                             fn_Koumoku.labelTag = "DEN_NO"
                             fn_Koumoku.labelText = "伝票No"
                             fn_Koumoku.isHdCol = True
@@ -254,13 +254,13 @@ Partial Module MDL_C22_004_Uri
                         fn_Koumoku.colType = enmColType.str
                         ' ADR3 is shown only when gunyGAIKOKU_RIYO is Ari; it is still added to
                         ' the list either way.
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 15
                         fn_Koumoku.labelTag = "ADR4"
                         fn_Koumoku.labelText = "納入先住所４"
                         fn_Koumoku.colType = enmColType.str
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 16
                         fn_Koumoku.labelTag = "TELNO"
@@ -276,7 +276,7 @@ Partial Module MDL_C22_004_Uri
                         fn_Koumoku.labelTag = "NOUNYU_GOTANTOU"
                         fn_Koumoku.labelText = "納入先ご担当"
                         fn_Koumoku.colType = enmColType.str
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 19
                         'スルー
@@ -346,31 +346,31 @@ Partial Module MDL_C22_004_Uri
                         fn_Koumoku.labelTag = "TUKA_CD"
                         fn_Koumoku.labelText = "通貨コード"
                         fn_Koumoku.colType = enmColType.str
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 36
                         fn_Koumoku.labelTag = "RATE"
                         fn_Koumoku.labelText = "レート"
                         fn_Koumoku.colType = enmColType.dec
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 37
                         fn_Koumoku.labelTag = "SHIP_VIA"
                         fn_Koumoku.labelText = "Ship Via"
                         fn_Koumoku.colType = enmColType.str
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 38
                         fn_Koumoku.labelTag = "VESSEL_NAME_TITLE"
                         fn_Koumoku.labelText = "船名等タイトル"
                         fn_Koumoku.colType = enmColType.str
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 39
                         fn_Koumoku.labelTag = "VESSEL_NAME"
                         fn_Koumoku.labelText = "船名等値"
                         fn_Koumoku.colType = enmColType.str
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 40
                         'スルー
@@ -425,7 +425,7 @@ Partial Module MDL_C22_004_Uri
                         ' This label text comes from a global rather than a literal. If
                         ' gstrKIKAKU_TITLE is empty, the KIKAKU item is not added, but its grid
                         ' cell stays reserved.
-                        fn_Koumoku.labelText = AppGlobals.gstrKIKAKU_TITLE
+                        fn_Koumoku.labelText = FK01.gstrKIKAKU_TITLE
                         fn_Koumoku.colType = enmColType.str
 
                     Case 3
@@ -499,13 +499,13 @@ Partial Module MDL_C22_004_Uri
                         fn_Koumoku.labelTag = "GAI_TANKA"
                         fn_Koumoku.labelText = "外貨単価"
                         fn_Koumoku.colType = enmColType.dec
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 19
                         fn_Koumoku.labelTag = "GAI_KIN"
                         fn_Koumoku.labelText = "外貨金額"
                         fn_Koumoku.colType = enmColType.dec
-                        fn_Koumoku.labelVisible = (AppGlobals.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        fn_Koumoku.labelVisible = (FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
 
                     Case 20
                         fn_Koumoku.labelTag = "BIKOU"
@@ -576,7 +576,7 @@ Partial Module MDL_C22_004_Uri
         Dim intRet As Integer = -255
         Dim lngRet As Integer
         Dim blnTrans As Boolean = False
-        Dim frmProgress As ProgressForm = Nothing
+        Dim frmProgress As FRM_COM09_001 = Nothing
         Dim sw As System.IO.StreamWriter = Nothing
 
         Try
@@ -607,9 +607,9 @@ Partial Module MDL_C22_004_Uri
             g_sHinSyuCd_Zei = ""
             ' A negative result aborts with -255. A positive result continues with g_sHinSyuCd_Zei
             ' left empty.
-            lngRet = ItemSearch.FK02_Search_Hin(AppGlobals.gunyZEI_CD, False, ItemSearch.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            lngRet = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If lngRet = 0 Then
-                g_sHinSyuCd_Zei = ItemSearch.gusrFK02_Hin.HIN_SYU_CD_URI
+                g_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_URI
             ElseIf lngRet < 0 Then
                 Exit Try
             End If
@@ -618,7 +618,7 @@ Partial Module MDL_C22_004_Uri
             Dim strLines() As String
             ' Result 15 gets its own message. Any other nonzero result keeps the message the
             ' callee put in PO_ErrMsg.
-            lngRet = DenkuLookup.FK07_SetDenkuLst("5", g_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
+            lngRet = FK07.FK07_SetDenkuLst("5", g_DenkuAll, Nothing, PO_ErrMsg, 1, "", False)
             If lngRet <> 0 Then
                 If lngRet = 15 Then
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & "（売上伝区マスタのデータが不足しています。）"
@@ -636,7 +636,7 @@ Partial Module MDL_C22_004_Uri
 
             ' The three stage names match the three phases below: reading, building slips, and
             ' registering.
-            frmProgress = New ProgressForm(PI_OwnerForm, True, New String() {"インポートファイルの読み込み", "登録する伝票データの内容を作成", m_SyoriNm(CInt(m_taisyo)) & "データの登録"})
+            frmProgress = New FRM_COM09_001(PI_OwnerForm, True, New String() {"インポートファイルの読み込み", "登録する伝票データの内容を作成", m_SyoriNm(CInt(m_taisyo)) & "データの登録"})
 
             'ファイル読み込み
             ReDim strLines(0)
@@ -752,7 +752,7 @@ Partial Module MDL_C22_004_Uri
             End Select
 
             'データ登録
-            If CInt(AppGlobals.gcnnMain.BeginTrans()) <> 0 Then
+            If CInt(FK01.gcnnMain.BeginTrans()) <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -770,7 +770,7 @@ Partial Module MDL_C22_004_Uri
                 Exit Try
             End If
 
-            AppGlobals.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' The flag must be cleared right after the commit, or Finally would roll back
             ' committed data.
             blnTrans = False
@@ -804,7 +804,7 @@ Partial Module MDL_C22_004_Uri
             ' Every exit before the commit rolls back, including Exit Try and exceptions, so no
             ' partial slip set is left in the database.
             If blnTrans Then
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnTrans = False
             End If
 

@@ -17,7 +17,7 @@ Module MDL_C22_Main
     ''' </summary>
     Public g_Errmsg As New List(Of gtypErrMsg)
     'メインダイアログ
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 #End Region
 
     Private m_mutex As Mutex
@@ -59,17 +59,17 @@ Module MDL_C22_Main
                 Call Application.SetCompatibleTextRenderingDefault(False)
 
                 'プログラムＩＤを設定
-                AppGlobals.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '共通部初期処理
-                ret = AppGlobals.FK01_Initialize(True, strMsg)
+                ret = FK01.FK01_Initialize(True, strMsg)
                 ' Exit Try skips FK01_Finalize. Finally still shows strMsg and releases the mutex.
                 If ret <> 0 Then
                     Exit Try
                 End If
 
                 '操作ログ（起動）
-                Call AppGlobals.FK01_WriteOpeLog("起動", "")
+                Call FK01.FK01_WriteOpeLog("起動", "")
 
                 Using objMainForm As New FRM_C22_001
                     ' A form whose DialogResult is already Abort after construction is never run.
@@ -78,7 +78,7 @@ Module MDL_C22_Main
                     End If
                 End Using
                 '共通部終了処理
-                AppGlobals.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
         Catch ex As Exception

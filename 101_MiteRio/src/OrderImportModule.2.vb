@@ -9,7 +9,7 @@ Partial Module OrderImportModule
 
     '汎用クラス変数
 
-    Private Function ReadImportDataToList(ByRef PI_frmSyori As ProgressForm, ByRef PO_sLineArray As String(), ByVal PI_Separator As Char, ByVal PI_FullPath As String, ByVal PI_IsIncludeHeader As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Private Function ReadImportDataToList(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_sLineArray As String(), ByVal PI_Separator As Char, ByVal PI_FullPath As String, ByVal PI_IsIncludeHeader As Boolean, ByRef PO_ErrMsg As String) As Integer
         ' Any Exit Try other than cancel returns -255 with PO_ErrMsg set.
         Dim retCode As Integer = -255
         Dim startIdx As Integer = 0

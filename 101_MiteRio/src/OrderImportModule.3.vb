@@ -68,7 +68,7 @@ Partial Module OrderImportModule
                             ' must share one fixed-width digit layout for string order to match
                             ' date order. A date equal to the lower limit passes.
                             If gunyINP_MIN_YMD_JYUHTU > PO_newRow("DEN_YMD").ToString Then
-                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "受注日が受発注入力可能年月日自(" & SqlFormatter.ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、取込処理できません。")
+                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "受注日が受発注入力可能年月日自(" & Com06.ToYMDFormat(gunyINP_MIN_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、取込処理できません。")
                                 PO_blnErrFlg = True
                             End If
                         End If
@@ -76,7 +76,7 @@ Partial Module OrderImportModule
                         ' passes, because only a greater one is rejected.
                         If Trim(gunyINP_MAX_YMD_JYUHTU) <> "" Then
                             If PO_newRow("DEN_YMD").ToString > gunyINP_MAX_YMD_JYUHTU Then
-                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "受注日が受発注入力可能年月日至(" & SqlFormatter.ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、取込処理できません。")
+                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "受注日が受発注入力可能年月日至(" & Com06.ToYMDFormat(gunyINP_MAX_YMD_JYUHTU, FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、取込処理できません。")
                                 PO_blnErrFlg = True
                             End If
                         End If
@@ -487,7 +487,7 @@ Partial Module OrderImportModule
                         ' s_RtVal is reused here to hold the lookup index. -1 means the code was
                         ' not found in g_DenkuAll, and the field is then cleared so the unknown
                         ' code is not kept in the row.
-                        s_RtVal = DenkuLookup.FK07_GetDenkuIdx(g_DenkuAll, PO_newRow("DENKU_CD").ToString)
+                        s_RtVal = FK07.FK07_GetDenkuIdx(g_DenkuAll, PO_newRow("DENKU_CD").ToString)
                         If s_RtVal = -1 Then
                             AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "伝区コードが不正です。")
                             PO_newRow("DENKU_CD") = ""

@@ -110,7 +110,7 @@ Partial Module OrderImportModule
 
                 ' In code entry mode the staff comes from the customer master. Otherwise it is the
                 ' logged-in input user and that user's department and business codes.
-                If AppGlobals.gunyINP_TAN_KBN = AppGlobals.genuINP_TAN_KBN.CODE Then
+                If FK01.gunyINP_TAN_KBN = FK01.genuINP_TAN_KBN.CODE Then
 
                     '得意先マスタの営（官）担当CDを取得する
                     If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso
@@ -142,9 +142,9 @@ Partial Module OrderImportModule
 
                 Else
 
-                    PO_newRow("TAN_CD") = AppGlobals.gstrInpMan
-                    PO_newRow("BUKA_CD") = AppGlobals.gstrInpBuka
-                    PO_newRow("JIGYOU_CD") = AppGlobals.gstrInpJigyou
+                    PO_newRow("TAN_CD") = FK01.gstrInpMan
+                    PO_newRow("BUKA_CD") = FK01.gstrInpBuka
+                    PO_newRow("JIGYOU_CD") = FK01.gstrInpJigyou
 
                 End If
 
@@ -296,7 +296,7 @@ Partial Module OrderImportModule
             If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
                 ' A domestic customer always gets JPY, overriding any currency in the file. A
                 ' foreign customer takes the master currency only when TUKA_CD was not selected.
-                If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = Definitions.genmGaikokumonoFlag.No Then
+                If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = FKDef.genmGaikokumonoFlag.No Then
                     PO_newRow("TUKA_CD") = "JPY"
                 Else
                     If IsKoumokuSelected("TUKA_CD") = False Then
@@ -332,13 +332,13 @@ Partial Module OrderImportModule
 
                 If IsKoumokuSelected("RATE") = False Then
                     ' The rate is looked up by currency and slip date (DEN_YMD).
-                    PO_newRow("RATE") = ExchangeRateModule.FK25_GetRate(PO_newRow("TUKA_CD").ToString(), PO_newRow("DEN_YMD").ToString())
+                    PO_newRow("RATE") = MDL_FK25.FK25_GetRate(PO_newRow("TUKA_CD").ToString(), PO_newRow("DEN_YMD").ToString())
                 Else
                     ' An imported rate is kept unless it is blank or zero. OrElse keeps CDec from
                     ' running on a blank value.
                     If PO_newRow("RATE").ToString.Trim = "" OrElse
                       CDec(PO_newRow("RATE")) = 0 Then
-                        PO_newRow("RATE") = ExchangeRateModule.FK25_GetRate(PO_newRow("TUKA_CD").ToString(), PO_newRow("DEN_YMD").ToString())
+                        PO_newRow("RATE") = MDL_FK25.FK25_GetRate(PO_newRow("TUKA_CD").ToString(), PO_newRow("DEN_YMD").ToString())
                     End If
 
                 End If
@@ -349,7 +349,7 @@ Partial Module OrderImportModule
             '*************************
 
             '国内の場合
-            If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = Definitions.genmGaikokumonoFlag.No Then
+            If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = FKDef.genmGaikokumonoFlag.No Then
 
                 '住所3が設定されている場合はクリア
                 PO_newRow("ADR3") = ""
@@ -426,7 +426,7 @@ Partial Module OrderImportModule
             'LOT_NO弄る
             If CInt(PO_newRow("HinLstIdx")) >= 0 Then
                 ' Non-lot products always lose their lot number, even an imported one.
-                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.LOT_FL <> Definitions.genmLotFl.Lot Then
+                If g_HinLst(PO_newRow("HinLstIdx")).HinMst.LOT_FL <> FKDef.genmLotFl.Lot Then
                     PO_newRow("LOT_NO") = ""
                 End If
             End If
@@ -464,7 +464,7 @@ Partial Module OrderImportModule
             '*************************
 
             '納期から取得した「消費税率」をアップデート
-            PO_newRow("ZEIRIT") = TaxRateModule.FK14_GetZeirit(g_KazeiAll, CStr(PO_newRow("KAZEI_CD")).Trim, CStr(PO_newRow("NOUKI_YMD")).Trim)
+            PO_newRow("ZEIRIT") = MDL_FK14.FK14_GetZeirit(g_KazeiAll, CStr(PO_newRow("KAZEI_CD")).Trim, CStr(PO_newRow("NOUKI_YMD")).Trim)
 
             '単価自動計算フラグ
             If IsKoumokuSelected("G_TANKA_FL") = False OrElse

@@ -35,7 +35,7 @@ Partial Module OrderImportModule
             '--------------------------------------------------------------
             '伝票保存するデータが指定されているかチェック
             '--------------------------------------------------------------
-            If g_Saiban.SaibanHou_Jyu = Definitions.genmSaibanHou.Nyuryoku Then
+            If g_Saiban.SaibanHou_Jyu = FKDef.genmSaibanHou.Nyuryoku Then
                 '入力の場合、伝票番号は必須
                 If IsKoumokuSelected("JYU_NO") = False Then
                     ' PI_Row is 0-based, and the error list stores the row number plus one.
@@ -58,8 +58,8 @@ Partial Module OrderImportModule
 
             ' Each cash/credit class accepts its own three slip codes plus 490 and 491. Any other
             ' GENKAKE_FL value skips this check.
-            Select Case CType(PO_newRow.Item("GENKAKE_FL"), Definitions.genmGenKakeFl)
-                Case Definitions.genmGenKakeFl.Kake
+            Select Case CType(PO_newRow.Item("GENKAKE_FL"), FKDef.genmGenKakeFl)
+                Case FKDef.genmGenKakeFl.Kake
                     Select Case PO_newRow.Item("DENKU_CD").ToString
                         Case "410", "412", "413", "490", "491"
                             '処理なし
@@ -68,7 +68,7 @@ Partial Module OrderImportModule
                             PO_blnErrFlg = True
                     End Select
 
-                Case Definitions.genmGenKakeFl.Cash
+                Case FKDef.genmGenKakeFl.Cash
                     Select Case PO_newRow.Item("DENKU_CD").ToString
                         Case "420", "422", "423", "490", "491"
                             '処理なし
@@ -77,7 +77,7 @@ Partial Module OrderImportModule
                             PO_blnErrFlg = True
                     End Select
 
-                Case Definitions.genmGenKakeFl.Mae
+                Case FKDef.genmGenKakeFl.Mae
                     Select Case PO_newRow.Item("DENKU_CD").ToString
                         Case "430", "432", "433", "490", "491"
                             '処理なし
@@ -108,7 +108,7 @@ Partial Module OrderImportModule
 
             'LOT管理商品で、LOTが指定されているかチェック
             If CInt(PO_newRow.Item("HinLstIdx")) >= 0 Then
-                If g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.LOT_FL = Definitions.genmLotFl.Lot Then '商品マスタがLOT管理する商品の場合
+                If g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.LOT_FL = FKDef.genmLotFl.Lot Then '商品マスタがLOT管理する商品の場合
                     If PO_newRow.Item("DENKU_CD").ToString.Trim <> "410" AndAlso PO_newRow.Item("DENKU_CD").ToString.Trim <> "420" AndAlso PO_newRow.Item("DENKU_CD").ToString.Trim <> "430" AndAlso PO_newRow.Item("LOT_NO").ToString.Trim <> "" Then
                         'LOTNoの指定は伝区410,420,430のみ可能
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "LOTNoの指定は伝区が受注のみ可能です。値引などでLOTNoを指定することはできません")
@@ -138,7 +138,7 @@ Partial Module OrderImportModule
                             ' A zero sequence means no lot stock is available as of the slip date.
                             If intLOT_RENBAN = 0 Then
                                 'LOT在庫がない場合もエラー
-                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "指定されたLOTNoは " & SqlFormatter.Com06_DayFmt(strTBD_YMD) &
+                                AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "指定されたLOTNoは " & Com06.Com06_DayFmt(strTBD_YMD) &
                                                " 時点で利用できる在庫がありません（ﾛｯﾄ連番単位の在庫）")
 
                                 PO_blnErrFlg = True
@@ -176,7 +176,7 @@ Partial Module OrderImportModule
                 ' With a negative KazeiLstIdx, the classification, effective-date and customer tax
                 ' checks are all skipped.
                 If CInt(PO_newRow.Item("KazeiLstIdx")) >= 0 Then
-                    If g_KazeiLst(CInt(PO_newRow.Item("KazeiLstIdx"))).KazeiMst.ZEIBUN <> Definitions.genmZeiBun.Uri Then
+                    If g_KazeiLst(CInt(PO_newRow.Item("KazeiLstIdx"))).KazeiMst.ZEIBUN <> FKDef.genmZeiBun.Uri Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "課税区分コードが不正です。課税区分分類が「売上」の課税区分を指定してください。")
                         PO_blnErrFlg = True
                     End If
@@ -186,17 +186,17 @@ Partial Module OrderImportModule
                         ' This is also a string comparison, against the earliest effective date of
                         ' the tax class.
                         If PO_newRow.Item("NOUKI_YMD").ToString.Trim < l_MinSEKOU Then
-                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "指定した税区分の施工日(" & SqlFormatter.Com06_DayFmt(l_MinSEKOU) & ")より納期が前のため登録できません。")
+                            AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "指定した税区分の施工日(" & Com06.Com06_DayFmt(l_MinSEKOU) & ")より納期が前のため登録できません。")
                             PO_blnErrFlg = True
                         End If
                     End If
 
                     If CInt(PO_newRow.Item("TokskLstIdx")) >= 0 Then
                         '得意先マスタ.取引先課税区分 = 【非課税】の場合、非課税の課税区分をセット
-                        If g_TokskLst(CInt(PO_newRow.Item("TokskLstIdx"))).TokskMst.TAX_PROC_FL = Definitions.genmTaxProcFl.Nasi Then
+                        If g_TokskLst(CInt(PO_newRow.Item("TokskLstIdx"))).TokskMst.TAX_PROC_FL = FKDef.genmTaxProcFl.Nasi Then
                             ' The classification and effective-date checks above used the imported
                             ' tax code. This replacement is not re-checked.
-                            PO_newRow.Item("KAZEI_CD") = AppGlobals.gunyHIKZI_URI_CD
+                            PO_newRow.Item("KAZEI_CD") = FK01.gunyHIKZI_URI_CD
                         End If
                     End If
 
@@ -207,7 +207,7 @@ Partial Module OrderImportModule
                    PO_newRow.Item("DENKU_CD").ToString = "420" OrElse
                    PO_newRow.Item("DENKU_CD").ToString = "430" Then
                 '在庫要の商品は倉庫の指定が必須かチェック
-                If CInt(PO_newRow.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need Then
+                If CInt(PO_newRow.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
                     If PO_newRow.Item("SOUKO_CD").ToString = "" Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "在庫管理要の商品は倉庫の指定が必須です。")
                         PO_blnErrFlg = True
@@ -275,7 +275,7 @@ Partial Module OrderImportModule
     ''' <param name="PI_IsIncludeHeader"></param>
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns>0:OK/100:中止/-255:Error</returns>
-    Private Function MakeJyuLst(ByRef PI_frmSyori As ProgressForm,
+    Private Function MakeJyuLst(ByRef PI_frmSyori As FRM_COM09_001,
                             ByRef PO_sLineArray() As String,
                             ByVal PI_IsIncludeHeader As Boolean,
                             ByRef PO_ErrMsg As String) As Integer

@@ -257,7 +257,7 @@ Partial Module OrderImportModule
                     ' The yen unit price is always derived from GAI_TANKA and RATE; a TANKA column
                     ' in the file is ignored. Example: 12.50 x 110 = 1375.00, rounded to
                     ' gKetaTANKA_SYOSU_DISP decimals by KNG_HSU_FL.
-                    PO_BdStruct.TANKA = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)                                  '単価
+                    PO_BdStruct.TANKA = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_TANKA * PO_HdStruct.RATE, gKetaTANKA_SYOSU_DISP, PO_HdStruct.KNG_HSU_FL, False)                                  '単価
                 End If
 
                 '******************************
@@ -269,7 +269,7 @@ Partial Module OrderImportModule
                     PO_BdStruct.KIN = 0
                 Else
                     '金額を計算(外貨額＊レートで求めた値を円額として計算する)
-                    PO_BdStruct.KIN = RoundingUtil.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
+                    PO_BdStruct.KIN = Com07.COM07_RoundDecimal(PO_BdStruct.GAI_KIN * PO_HdStruct.RATE, 0, PO_HdStruct.KNG_HSU_FL, False)
                 End If
             Else
                 '*******************************************************

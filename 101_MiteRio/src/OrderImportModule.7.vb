@@ -54,13 +54,13 @@ Partial Module OrderImportModule
 			PO_BdStruct.DENKU_CD = PO_ImpData("DENKU_CD").ToString.Trim
 
 			'出荷フラグ
-			PO_BdStruct.SYUKKA_FL = Definitions.genmSyukkaFl.Mi
+			PO_BdStruct.SYUKKA_FL = FKDef.genmSyukkaFl.Mi
 
 			'倉庫コード
 			If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
 				' A warehouse code is set only when the product was found and it is stock-managed.
 				' Otherwise it keeps the value from Initialize.
-				If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = Definitions.InventoryRequirement.Need Then
+				If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
 					PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim
 				End If
 			End If
@@ -275,7 +275,7 @@ Partial Module OrderImportModule
 			PO_BdStruct.DENKU_CD = PO_ImpData("DENKU_CD").ToString.Trim
 
 			'出荷フラグ
-			PO_BdStruct.SYUKKA_FL = Definitions.genmSyukkaFl.Mi
+			PO_BdStruct.SYUKKA_FL = FKDef.genmSyukkaFl.Mi
 
 			'品名コード
 			PO_BdStruct.HIN_CD = PO_ImpData("HIN_CD").ToString.Trim
@@ -457,7 +457,7 @@ Partial Module OrderImportModule
 			PO_BdStruct.DENKU_CD = PO_ImpData("DENKU_CD").ToString.Trim
 
 			'出荷フラグ
-			PO_BdStruct.SYUKKA_FL = Definitions.genmSyukkaFl.Mi
+			PO_BdStruct.SYUKKA_FL = FKDef.genmSyukkaFl.Mi
 
 			'倉庫コード
 			PO_BdStruct.SOUKO_CD = ""

@@ -12,7 +12,7 @@ Partial Module OrderImportModule
     '処理件数
 
 
-    Private Function InsertJyuDataFromList(ByRef PI_frmSyori As ProgressForm, ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
+    Private Function InsertJyuDataFromList(ByRef PI_frmSyori As FRM_COM09_001, ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
         Dim RtnCode As Integer = -255
         Try
 
@@ -21,7 +21,7 @@ Partial Module OrderImportModule
             '受注伝票登録処理
 
             'サーバー日時を取得
-            Dim svrTime As String = AppGlobals.gcnnMain.GetSvrTime(False)
+            Dim svrTime As String = FK01.gcnnMain.GetSvrTime(False)
 
             ' Progress step 2 is used for registration; the total is the number of headers to
             ' insert.
@@ -88,10 +88,10 @@ Partial Module OrderImportModule
         ' termination.
         Dim RtnCode As Integer = -255  '関数戻り値
         Dim Ret As Integer                   '内部Function戻り値
-        Dim iRet As CommonDefs.Com01Err
+        Dim iRet As Com01Def.Com01Err
         Dim strSvrDate As String       'サーバー日付
         Dim IsTran As Boolean = False
-        Dim frmSyori As ProgressForm = Nothing
+        Dim frmSyori As FRM_COM09_001 = Nothing
         Dim ds As DataSet = Nothing
 
 
@@ -101,25 +101,25 @@ Partial Module OrderImportModule
             ' Cleared so the error log lists only orders from this run.
             m_ImpErrLst.Clear()
 
-            frmSyori = New ProgressForm(PI_OwnerForm, True, New String() {"削除データの読み込み", "受注データの削除"})
+            frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {"削除データの読み込み", "受注データの削除"})
             ' Range 2 matches the two CountUp(0) calls, one after the shipment check and one after
             ' loading the targets.
             frmSyori.ShowProgress(0, 0, 2)
 
             '削除データ読込み
             '
-            strSvrDate = AppGlobals.gcnnMain.GetSvrTime(False)
+            strSvrDate = FK01.gcnnMain.GetSvrTime(False)
 
 
             ' The check runs before anything is deleted, so a single shipped order blocks the
             ' whole batch.
             Dim strSql As String = MakeSqlJyuSyukka_Check(PO_ErrMsg)
             ds = New DataSet
-            iRet = AppGlobals.gcnnMain.ExecuteAdapter(strSql, ds, "")
+            iRet = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
             ' ExecuteAdapter returning Ok means the check query found rows, i.e. shipped orders
             ' exist, so Ok is the failure path here and Inv is the one that continues to deletion.
             Select Case iRet
-                Case CommonDefs.Com01Err.Ok '出荷済データが存在する場合
+                Case Com01Def.Com01Err.Ok '出荷済データが存在する場合
                     '出荷済フラグONの受注番号を抽出し、エラーリストに追加
                     For ii As Integer = 0 To ds.Tables(0).Rows.Count - 1
 
@@ -144,7 +144,7 @@ Partial Module OrderImportModule
                     ' Nothing is deleted in this case; the detail goes to the log file and
                     ' g_Errmsg, not PO_ErrMsg.
                     RtnCode = -50
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     '出荷済データが存在しない場合は戻り値を正常終了を設定
                     '削除処理続行
                     frmSyori.CountUp(0)
@@ -185,8 +185,8 @@ Partial Module OrderImportModule
 
                     'トランザクション開始
                     '
-                    iRet = AppGlobals.gcnnMain.BeginTrans
-                    If iRet <> CommonDefs.Com01Err.Ok Then
+                    iRet = FK01.gcnnMain.BeginTrans
+                    If iRet <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "トランザクションの開始に失敗しました。"
                         Exit Try
                     Else
@@ -216,7 +216,7 @@ Partial Module OrderImportModule
 
                     'コミット
                     '
-                    AppGlobals.gcnnMain.Commit()
+                    FK01.gcnnMain.Commit()
                     ' Must be cleared only after Commit; otherwise the Finally block would roll
                     ' back a committed batch.
                     IsTran = False
@@ -239,7 +239,7 @@ Partial Module OrderImportModule
             ' failed or cancelled delete rolls back every order deleted so far, including a cancel
             ' after the last one.
             If IsTran Then
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 IsTran = False
             End If
 
@@ -293,21 +293,21 @@ Partial Module OrderImportModule
             If .JyuNo_Fr <> "" Then
                 ' The order number is padded on the left to 9 characters to match how JYU_NO is
                 ' compared; it is an exact match, not a range.
-                strSql.AppendLine(" JH.JYU_NO = '" & SqlFormatter.Com06_ForSql(.JyuNo_Fr.Trim.PadLeft(9), False) & "' AND ")
+                strSql.AppendLine(" JH.JYU_NO = '" & Com06.Com06_ForSql(.JyuNo_Fr.Trim.PadLeft(9), False) & "' AND ")
             End If
 
             If .Trk_Ymd_Fr <> "" Then
-                strSql.AppendLine(" JH.TRK_YMD >= '" & SqlFormatter.Com06_ForSql(.Trk_Ymd_Fr, False) & "' AND ")
+                strSql.AppendLine(" JH.TRK_YMD >= '" & Com06.Com06_ForSql(.Trk_Ymd_Fr, False) & "' AND ")
             End If
             If .Trk_Ymd_To <> "" Then
-                strSql.AppendLine(" JH.TRK_YMD <= '" & SqlFormatter.Com06_ForSql(.Trk_Ymd_To, False) & "' AND ")
+                strSql.AppendLine(" JH.TRK_YMD <= '" & Com06.Com06_ForSql(.Trk_Ymd_To, False) & "' AND ")
             End If
         End With
 
         ' Only imported slips of the current company are checked, the same scope the deletion is
         ' meant to cover.
         strSql.AppendLine(" JH.IMPORT_FL = " & 1 & " AND ")
-        strSql.AppendLine(" JH.KAISYA_CD = '" & SqlFormatter.Com06_ForSql(AppGlobals.gstrKaiCd, False) & "' ")
+        strSql.AppendLine(" JH.KAISYA_CD = '" & Com06.Com06_ForSql(FK01.gstrKaiCd, False) & "' ")
 
         strSql.AppendLine("ORDER BY ")
         strSql.AppendLine(" JH.JDATA_NO ASC ")

@@ -137,7 +137,7 @@ Partial Module OrderImportModule
                         ' JYU_NO is offered only when the order-number method is Nyuryoku.
                         ' Otherwise no labelText is set here, and the empty-text check below
                         ' leaves it out of the list, as long as Initialize leaves labelText empty.
-                        If g_Saiban.SaibanHou_Jyu = Definitions.genmSaibanHou.Nyuryoku Then
+                        If g_Saiban.SaibanHou_Jyu = FKDef.genmSaibanHou.Nyuryoku Then
                             KoumokutypLabel.labelTag = "JYU_NO"
                             KoumokutypLabel.labelText = "受注No"
                             KoumokutypLabel.isHdCol = True
@@ -240,12 +240,12 @@ Partial Module OrderImportModule
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
                         ' This field and the other GAIKOKU_RIYO fields are added to the list in
                         ' every case; the flag only decides whether they are shown.
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 15
                         KoumokutypLabel.labelTag = "ADR4"
                         KoumokutypLabel.labelText = "納入先住所４"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 16
                         KoumokutypLabel.labelTag = "TELNO"
                         KoumokutypLabel.labelText = "電話番号"
@@ -258,7 +258,7 @@ Partial Module OrderImportModule
                         KoumokutypLabel.labelTag = "NOUNYU_GOTANTOU"
                         KoumokutypLabel.labelText = "納入先ご担当"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 21
                         KoumokutypLabel.labelTag = "TIKU_CD"
                         KoumokutypLabel.labelText = "地区コード"
@@ -295,27 +295,27 @@ Partial Module OrderImportModule
                         KoumokutypLabel.labelTag = "TUKA_CD"
                         KoumokutypLabel.labelText = "通貨コード"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 36
                         KoumokutypLabel.labelTag = "RATE"
                         KoumokutypLabel.labelText = "レート"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.dec
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 37
                         KoumokutypLabel.labelTag = "SHIP_VIA"
                         KoumokutypLabel.labelText = "Ship Via"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 38
                         KoumokutypLabel.labelTag = "VESSEL_NAME_TITLE"
                         KoumokutypLabel.labelText = "船名等タイトル"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 39
                         KoumokutypLabel.labelTag = "VESSEL_NAME"
                         KoumokutypLabel.labelText = "船名等値"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case Else
                         ' Indexes with no field, such as 3 to 6 or 13, are skipped but still use
                         ' up their grid position. Continue For lets the loop go on to 42.
@@ -351,7 +351,7 @@ Partial Module OrderImportModule
                         KoumokutypLabel.labelTag = "KIKAKU"
                         ' The label text comes from AppGlobals.gstrKIKAKU_TITLE. If that is empty,
                         ' the empty-text check drops KIKAKU from the list.
-                        KoumokutypLabel.labelText = AppGlobals.gstrKIKAKU_TITLE
+                        KoumokutypLabel.labelText = FK01.gstrKIKAKU_TITLE
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.str
                     Case 3
                         KoumokutypLabel.labelTag = "TANI_NM"
@@ -401,12 +401,12 @@ Partial Module OrderImportModule
                         KoumokutypLabel.labelTag = "GAI_TANKA"
                         KoumokutypLabel.labelText = "外貨単価"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.dec
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 19
                         KoumokutypLabel.labelTag = "GAI_KIN"
                         KoumokutypLabel.labelText = "外貨金額"
                         KoumokutypLabel.colType = SlipImportHelpers.enmColType.dec
-                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari)
+                        KoumokutypLabel.labelVisible = (gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari)
                     Case 20
                         KoumokutypLabel.labelTag = "BIKOU"
                         KoumokutypLabel.labelText = "備考１"
@@ -470,7 +470,7 @@ Partial Module OrderImportModule
 
         Dim iRet As Integer
         Dim blnTrans As Boolean = False
-        Dim frmCom09_001 As ProgressForm = Nothing
+        Dim frmCom09_001 As FRM_COM09_001 = Nothing
         Dim sw As System.IO.StreamWriter = Nothing
 
         Try
@@ -503,10 +503,10 @@ Partial Module OrderImportModule
             g_sHinSyuCd_Zei = "" '消費税用品種コード
             ' 0 sets the tax item-type code. A positive result goes on with an empty code, and a
             ' negative result aborts.
-            iRet = FK02_Search_Hin(gunyZEI_CD, False, ItemSearch.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            iRet = FK02_Search_Hin(gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If iRet = 0 Then
                 '消費税品種コード
-                g_sHinSyuCd_Zei = ItemSearch.gusrFK02_Hin.HIN_SYU_CD_JYU
+                g_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_JYU
             ElseIf iRet < 0 Then
                 Exit Try
             End If
@@ -530,7 +530,7 @@ Partial Module OrderImportModule
             Next
 
             '★ 1.全件対象、形式チェック、伝区存在チェック処理 -----------
-            frmCom09_001 = New ProgressForm(PI_OwnerForm, True, New String() {"インポートファイルの読み込み", "登録する伝票データの内容を作成", m_SyoriNm(m_taisyo) & "データの登録"})
+            frmCom09_001 = New FRM_COM09_001(PI_OwnerForm, True, New String() {"インポートファイルの読み込み", "登録する伝票データの内容を作成", m_SyoriNm(m_taisyo) & "データの登録"})
 
             Dim Rows(0) As String
 

@@ -13,7 +13,7 @@ Public Class ProductClassRepository
 
     ''//***ComプロパティNEW***
     '基本Componentオブジェクト
-    Public Session As DatabaseAccess
+    Public Session As Com01
     ''//*********************
 
 
@@ -26,7 +26,7 @@ Public Class ProductClassRepository
     '/
     '/Description :
     '/*
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         MyBase.New()
         '基本Componentオブジェクト初期化チェック
         If PI_Com01 Is Nothing Then
@@ -55,7 +55,7 @@ Public Class ProductClassRepository
                                ByRef PO_DataList As List(Of MasterDefinitions.ProductClassRecord), _
                                ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As CommonDefs.Com01Err
+        Dim Ret As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim row As DataRow
@@ -89,7 +89,7 @@ Public Class ProductClassRepository
             End If
 
             'データ無しチェック
-            If Ret = CommonDefs.Com01Err.Inv Then
+            If Ret = Com01Def.Com01Err.Inv Then
                 GetHinBnr = 15
                 ds.Dispose()
                 ds = Nothing
@@ -189,7 +189,7 @@ Public Class ProductClassRepository
                                     ByRef PI_TableNm As String, _
                                     ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As CommonDefs.Com01Err
+        Dim Ret As Com01Def.Com01Err
         Dim strSQL As String
 
         GetHinBnr = -255
@@ -214,7 +214,7 @@ Public Class ProductClassRepository
             End If
 
             'データ無しチェック
-            If Ret = CommonDefs.Com01Err.Inv Then
+            If Ret = Com01Def.Com01Err.Inv Then
                 ' On 15, PO_Ds is returned as ExecuteAdapter left it.
                 GetHinBnr = 15
 
@@ -308,7 +308,7 @@ Public Class ProductClassRepository
                                   ByRef PO_Data As MasterDefinitions.ProductClassRecord, _
                                   ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As CommonDefs.Com01Err
+        Dim Ret As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
 
@@ -334,7 +334,7 @@ Public Class ProductClassRepository
             End If
 
             'データ無しチェック
-            If Ret = CommonDefs.Com01Err.Inv Then
+            If Ret = Com01Def.Com01Err.Inv Then
                 GetOneHinBnr = 15
                 ds.Dispose()
                 ds = Nothing
@@ -389,7 +389,7 @@ Public Class ProductClassRepository
                                     ByRef PI_CanCommit As Boolean, _
                                     ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As CommonDefs.Com01Err
+        Dim Ret As Com01Def.Com01Err
         Dim changTran As Boolean = False                    'トランザクション開始フラグ
         Dim strSQL As String
 
@@ -401,7 +401,7 @@ Public Class ProductClassRepository
             'TRANSACTION開始
             If PI_CanCommit Then
                 Ret = Session.BeginTrans()
-                If Ret <> CommonDefs.Com01Err.Ok Then
+                If Ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -450,20 +450,20 @@ Public Class ProductClassRepository
 
             ' -100 reports a duplicate key and -115 a lock conflict. Every other failure leaves
             ' -255.
-            If Ret = CommonDefs.Com01Err.PrKeyErr Then
+            If Ret = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_AddStruct.KBN & "]、商品分類コード[" & PI_AddStruct.CD & "])"
                 FncInsert = -100
                 Exit Try
 
-            ElseIf Ret = CommonDefs.Com01Err.LockErr Then
+            ElseIf Ret = Com01Def.Com01Err.LockErr Then
                 'ロックエラー（ちょうど他処理が追加してしまった場合)
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_AddStruct.KBN & "]、商品分類コード[" & PI_AddStruct.CD & "])"
                 FncInsert = -115
                 Exit Try
 
-            ElseIf Ret <> CommonDefs.Com01Err.Ok Then
+            ElseIf Ret <> Com01Def.Com01Err.Ok Then
                 'エラー
                 PO_ErrMsg = "商品分類マスタの追加に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_AddStruct.KBN & "]、商品分類コード[" & PI_AddStruct.CD & "])"
@@ -511,7 +511,7 @@ Public Class ProductClassRepository
                               ByRef PI_CanCommit As Boolean, _
                               ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As CommonDefs.Com01Err
+        Dim Ret As Com01Def.Com01Err
         Dim changTran As Boolean = False                    'トランザクション開始フラグ
         Dim strSQL As String                                'SQL
         Dim iUpdRec As Integer
@@ -526,7 +526,7 @@ Public Class ProductClassRepository
             'TRANSACTION開始
             If PI_CanCommit Then
                 Ret = Session.BeginTrans()
-                If Ret <> CommonDefs.Com01Err.Ok Then
+                If Ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -564,7 +564,7 @@ Public Class ProductClassRepository
 
             'UPDATE実行
             Ret = Session.RunSql(strSQL, iUpdRec)
-            If Ret = CommonDefs.Com01Err.LockErr Then
+            If Ret = Com01Def.Com01Err.LockErr Then
                 'ロックエラー（自分以外のトランザクションがPKのレコードをロックした)
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_UpdStruct.KBN & "]、商品分類コード[" & PI_UpdStruct.CD & "])"
@@ -624,7 +624,7 @@ Public Class ProductClassRepository
                                     ByRef PI_CanCommit As Boolean, _
                                     ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As CommonDefs.Com01Err
+        Dim Ret As Com01Def.Com01Err
         Dim changTran As Boolean = False                    'トランザクション開始フラグ
         Dim strSQL As String                                'SQL
         Dim wRet As Integer
@@ -647,7 +647,7 @@ Public Class ProductClassRepository
             'TRANSACTION開始
             If PI_CanCommit Then
                 Ret = Session.BeginTrans()
-                If Ret <> CommonDefs.Com01Err.Ok Then
+                If Ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -674,7 +674,7 @@ Public Class ProductClassRepository
 
             'DELETE実行
             Ret = Session.RunSql(strSQL, 0)
-            If Ret = CommonDefs.Com01Err.LockErr Then
+            If Ret = Com01Def.Com01Err.LockErr Then
                 'ロックエラー（自分以外のトランザクションがPKのレコードをロックした)
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
@@ -726,7 +726,7 @@ Public Class ProductClassRepository
                                  ByRef PO_ErrMsg As String, _
                                  Optional PI_OldCnter As Integer = -1) As Integer
 
-        Dim Ret As CommonDefs.Com01Err                                'SQL文実行結果
+        Dim Ret As Com01Def.Com01Err                                'SQL文実行結果
         Dim strSQL As String                                'SQL文
         Dim ds As DataSet = Nothing                         'SELECT結果格納領域
 
@@ -755,13 +755,13 @@ Public Class ProductClassRepository
             Select Case Ret
                 ' A lock conflict leaves the result at -255 with a message. FncInsert, FncUpdate
                 ' and FncDelete return -115 only for a LockErr from their own statement.
-                Case CommonDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     '排他エラー(他のトランザクションがロック中)
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
                     Exit Try
 
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'ロックできた
                     If PI_OldCnter <> -1 Then
                         '読み込んだ時点のCNTERと一致しているか？
@@ -774,7 +774,7 @@ Public Class ProductClassRepository
                     End If
                 ' Inv means the SELECT found no row for this company, class and code. The caller
                 ' receives -150 so it can report a deletion rather than a lock conflict.
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     '※ロックされてない場合、すでに削除されている（自処理、他処理問わず）
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"
                     PO_ErrMsg = PO_ErrMsg & "(商品分類マスタ　商品分類区分[" & PI_Kbn & "]、商品分類コード[" & PI_Cd & "])"
@@ -828,7 +828,7 @@ Public Class ProductClassRepository
                                    ByVal PI_DelCd As String, _
                                    ByRef PO_ErrMsg As String) As Integer
 
-        Dim Ret As CommonDefs.Com01Err                                'SQL文実行結果
+        Dim Ret As Com01Def.Com01Err                                'SQL文実行結果
         Dim strSQL As String                                'SQL文
         Dim ds As DataSet = Nothing                         'SELECT結果格納領域
         Dim strTable As String                              '検索テーブル
@@ -890,7 +890,7 @@ Public Class ProductClassRepository
                 PO_ErrMsg = "この商品分類は" & strMsgTable & "で使用されているため削除できません(商品分類区分[" & PI_DelKbn & "]、商品分類コード[" & PI_DelCd & "])"
 
                 Exit Try
-            ElseIf Ret <> CommonDefs.Com01Err.Inv Then
+            ElseIf Ret <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = strMsgTable & "での使用チェックに失敗しました(商品分類区分[" & PI_DelKbn & "]、商品分類コード[" & PI_DelCd & "])"
 
                 Exit Try

@@ -22,20 +22,20 @@ Public Class ProductTypeRepository
         ''' after it.
         ''' </summary>
         Public Code As String                    '商品種別コード
-        Public Division As Definitions.genmHinSyuBnr               '品種分類区分
+        Public Division As FKDef.genmHinSyuBnr               '品種分類区分
         Public Name As String                    '商品種別名
         Public Remarks As String                    '商品種別略名
-        Public OrderUsage As Definitions.genmHinSyuSiyo                 '採用区分（受注）
+        Public OrderUsage As FKDef.genmHinSyuSiyo                 '採用区分（受注）
         Public OrderSortKey As Integer             '優先順位（受注）
-        Public SIYO_URI As Definitions.genmHinSyuSiyo                 '採用区分（売上）
+        Public SIYO_URI As FKDef.genmHinSyuSiyo                 '採用区分（売上）
         Public JUNJO_URI As Integer             '優先順位（売上）
-        Public PurchaseOrderUsage As Definitions.genmHinSyuSiyo                 '採用区分（発注）
+        Public PurchaseOrderUsage As FKDef.genmHinSyuSiyo                 '採用区分（発注）
         Public JUNJO_HTU As Integer             '優先順位（発注）
-        Public PurchaseUsage As Definitions.genmHinSyuSiyo                 '採用区分（仕入）
+        Public PurchaseUsage As FKDef.genmHinSyuSiyo                 '採用区分（仕入）
         Public JUNJO_SIR As Integer             '優先順位（仕入）
-        Public StockMovementUsage As Definitions.genmHinSyuSiyo                 '採用区分（入出庫）
+        Public StockMovementUsage As FKDef.genmHinSyuSiyo                 '採用区分（入出庫）
         Public JUNJO_NSK As Integer             '優先順位（入出庫）
-        Public ProductionUsage As Definitions.genmHinSyuSiyo                 '採用区分（生産）
+        Public ProductionUsage As FKDef.genmHinSyuSiyo                 '採用区分（生産）
         Public JUNJO_PRD As Integer             '優先順位（生産）
         Public RegisteredDate As String               '登録日時
         Public ModifiedDate As String               '最終更新日時
@@ -50,20 +50,20 @@ Public Class ProductTypeRepository
         ''' </summary>
         Public Sub Initialize()
             Code = ""
-            Division = Definitions.genmHinSyuBnr.Zaiko
+            Division = FKDef.genmHinSyuBnr.Zaiko
             Name = ""
             Remarks = ""
-            OrderUsage = Definitions.genmHinSyuSiyo.SiyoOff
+            OrderUsage = FKDef.genmHinSyuSiyo.SiyoOff
             OrderSortKey = 255
-            SIYO_URI = Definitions.genmHinSyuSiyo.SiyoOff
+            SIYO_URI = FKDef.genmHinSyuSiyo.SiyoOff
             JUNJO_URI = 255
-            PurchaseOrderUsage = Definitions.genmHinSyuSiyo.SiyoOff
+            PurchaseOrderUsage = FKDef.genmHinSyuSiyo.SiyoOff
             JUNJO_HTU = 255
-            PurchaseUsage = Definitions.genmHinSyuSiyo.SiyoOff
+            PurchaseUsage = FKDef.genmHinSyuSiyo.SiyoOff
             JUNJO_SIR = 255
-            StockMovementUsage = Definitions.genmHinSyuSiyo.SiyoOff
+            StockMovementUsage = FKDef.genmHinSyuSiyo.SiyoOff
             JUNJO_NSK = 255
-            ProductionUsage = Definitions.genmHinSyuSiyo.SiyoOff
+            ProductionUsage = FKDef.genmHinSyuSiyo.SiyoOff
             JUNJO_PRD = 255
             RegisteredDate = ""
             ModifiedDate = ""
@@ -119,7 +119,7 @@ Public Class ProductTypeRepository
     '------------------------------------------------------------------------------------------------------------------------
     ' メンバー変数定義
     '------------------------------------------------------------------------------------------------------------------------
-    Public DataAccess As DatabaseAccess           'DatabaseAccessクラスのインスタンス
+    Public DataAccess As Com01           'DatabaseAccessクラスのインスタンス
 
     ''' <summary>
     ''' Search conditions read by FncMakeSqlRead. They persist between calls: the single-type
@@ -130,7 +130,7 @@ Public Class ProductTypeRepository
     '------------------------------------------------------------------------------------------------------------------------
     ' プロシージャー
     '------------------------------------------------------------------------------------------------------------------------
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         ' Rejects Nothing here, so later methods can use DataAccess without a check.
         If PI_Com01 Is Nothing Then
             Throw New Exception("ProductTypeRepository初期化エラー  PI_Com01がNothingです")
@@ -149,7 +149,7 @@ Public Class ProductTypeRepository
     Public Overloads Function GetHinSyu(ByRef PO_DataList As List(Of ProductTypeRecord) _
                               , ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
-        Dim intRtn As CommonDefs.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim dsHinSyu As DataSet = Nothing
         Dim typHinSyu As New ProductTypeRecord
         ' Returns 0 with the rows in code order, 15 when nothing matches (list empty, no
@@ -185,7 +185,7 @@ Public Class ProductTypeRepository
 
             ' Checked after the negative case. Inv means no matching rows and returns 15
             ' without a message.
-            If intRtn = CommonDefs.Com01Err.Inv Then
+            If intRtn = Com01Def.Com01Err.Inv Then
                 intRtnCs = 15
                 dsHinSyu.Dispose()
                 dsHinSyu = Nothing
@@ -251,20 +251,20 @@ Exit_Renamed:
             ' A NULL in any of these columns makes CType throw. The caller's Catch then fails
             ' the whole read with -255.
             PO_Struct.Code = CType(.Item("HIN_SYU_CD"), String)               '商品種別コード
-            PO_Struct.Division = CType(.Item("HIN_SYU_BNR"), Definitions.genmHinSyuBnr)             '品種分類区分（代表品種）
+            PO_Struct.Division = CType(.Item("HIN_SYU_BNR"), FKDef.genmHinSyuBnr)             '品種分類区分（代表品種）
             PO_Struct.Name = CType(.Item("HIN_SYU_NM"), String)               '商品種別名
             PO_Struct.Remarks = CType(.Item("HIN_SYU_RM"), String)               '商品種別略名
-            PO_Struct.OrderUsage = CType(.Item("SIYO_JYU"), Definitions.genmHinSyuSiyo)           '採用区分（受注）
+            PO_Struct.OrderUsage = CType(.Item("SIYO_JYU"), FKDef.genmHinSyuSiyo)           '採用区分（受注）
             PO_Struct.OrderSortKey = CType(.Item("JUNJO_JYU"), Integer)        '優先順位（受注）
-            PO_Struct.SIYO_URI = CType(.Item("SIYO_URI"), Definitions.genmHinSyuSiyo)           '採用区分（売上）
+            PO_Struct.SIYO_URI = CType(.Item("SIYO_URI"), FKDef.genmHinSyuSiyo)           '採用区分（売上）
             PO_Struct.JUNJO_URI = CType(.Item("JUNJO_URI"), Integer)        '優先順位（売上）
-            PO_Struct.PurchaseOrderUsage = CType(.Item("SIYO_HTU"), Definitions.genmHinSyuSiyo)           '採用区分（発注）
+            PO_Struct.PurchaseOrderUsage = CType(.Item("SIYO_HTU"), FKDef.genmHinSyuSiyo)           '採用区分（発注）
             PO_Struct.JUNJO_HTU = CType(.Item("JUNJO_HTU"), Integer)        '優先順位（発注）
-            PO_Struct.PurchaseUsage = CType(.Item("SIYO_SIR"), Definitions.genmHinSyuSiyo)           '採用区分（仕入）
+            PO_Struct.PurchaseUsage = CType(.Item("SIYO_SIR"), FKDef.genmHinSyuSiyo)           '採用区分（仕入）
             PO_Struct.JUNJO_SIR = CType(.Item("JUNJO_SIR"), Integer)        '優先順位（仕入）
-            PO_Struct.StockMovementUsage = CType(.Item("SIYO_NSK"), Definitions.genmHinSyuSiyo)           '採用区分（入出庫）
+            PO_Struct.StockMovementUsage = CType(.Item("SIYO_NSK"), FKDef.genmHinSyuSiyo)           '採用区分（入出庫）
             PO_Struct.JUNJO_NSK = CType(.Item("JUNJO_NSK"), Integer)        '優先順位（入出庫）
-            PO_Struct.ProductionUsage = CType(.Item("SIYO_PRD"), Definitions.genmHinSyuSiyo)           '採用区分（生産）
+            PO_Struct.ProductionUsage = CType(.Item("SIYO_PRD"), FKDef.genmHinSyuSiyo)           '採用区分（生産）
             PO_Struct.JUNJO_PRD = CType(.Item("JUNJO_PRD"), Integer)        '優先順位（生産）
             ' The invariant format writes '/' and ':' as given on any machine locale. The same
             ' text is sent back unchanged as the date literal by FncInsert and FncUpdate.
@@ -286,7 +286,7 @@ Exit_Renamed:
 
         '**********初期処理**********
         Dim strSql As String
-        Dim intRtn As CommonDefs.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         ' Fills the caller's DataSet under PI_TableNm and leaves it to the caller to dispose.
         ' Returns 0, 15 when no rows match, or -255 with PO_ErrMsg.
         Dim intRtnCs As Integer = -255
@@ -313,7 +313,7 @@ Exit_Renamed:
                 GoTo Err_Renamed
             End If
 
-            If intRtn = CommonDefs.Com01Err.Inv Then
+            If intRtn = Com01Def.Com01Err.Inv Then
                 intRtnCs = 15
                 GoTo Err_Renamed
             End If
@@ -362,7 +362,7 @@ Err_Renamed:
             '                               　符号 (=) ＊自動付加される空白が無視される数値（数量）等が対象
             '                               　範囲指定………メソッドが確定するまでは符号(>=,<=)で暫定対処(フェーズ２以降)
             If .Code <> "" Then
-                strSql &= " HNS.HIN_SYU_CD = '" & SqlFormatter.Com06_ForSql(.Code, False) & "' AND "
+                strSql &= " HNS.HIN_SYU_CD = '" & Com06.Com06_ForSql(.Code, False) & "' AND "
             End If
 
             ' The enum is written as its number, so Inventory compares HIN_SYU_BNR with '1'.
@@ -372,20 +372,20 @@ Err_Renamed:
             ' Both bounds are inclusive and passed as text literals for SQL Server to compare
             ' with the column.
             If .TrkDate1 <> "" Then
-                strSql &= " HNS.TRK_YMD >= '" & SqlFormatter.Com06_ForSql(.TrkDate1, False) & "' AND "
+                strSql &= " HNS.TRK_YMD >= '" & Com06.Com06_ForSql(.TrkDate1, False) & "' AND "
             End If
             If .TrkDate2 <> "" Then
-                strSql &= " HNS.TRK_YMD <= '" & SqlFormatter.Com06_ForSql(.TrkDate2, False) & "' AND "
+                strSql &= " HNS.TRK_YMD <= '" & Com06.Com06_ForSql(.TrkDate2, False) & "' AND "
             End If
             If .MntDate1 <> "" Then
-                strSql &= " HNS.MNT_YMD >= '" & SqlFormatter.Com06_ForSql(.MntDate1, False) & "' AND "
+                strSql &= " HNS.MNT_YMD >= '" & Com06.Com06_ForSql(.MntDate1, False) & "' AND "
             End If
             If .MntDate2 <> "" Then
-                strSql &= " HNS.MNT_YMD <= '" & SqlFormatter.Com06_ForSql(.MntDate2, False) & "' AND "
+                strSql &= " HNS.MNT_YMD <= '" & Com06.Com06_ForSql(.MntDate2, False) & "' AND "
             End If
 
             If .Inpman <> "" Then
-                strSql &= " HNS.INPMAN = '" & SqlFormatter.Com06_ForSql(.Inpman, False) & "' AND "
+                strSql &= " HNS.INPMAN = '" & Com06.Com06_ForSql(.Inpman, False) & "' AND "
             End If
 
 
@@ -397,7 +397,7 @@ Err_Renamed:
 
             ' Every statement in this class is limited to AppGlobals.gstrKaiCd, so the same
             ' type code under another company is never read or changed.
-            strSql &= " HNS.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSql &= " HNS.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ' Code order makes Rows(0) in GetOneHinSyu the smallest code whenever the filter
             ' matches more than one row.
@@ -418,7 +418,7 @@ Err_Renamed:
                               , ByRef PO_ErrMsg As String) As Integer
 
         Dim strSQL As String
-        Dim intRtn As CommonDefs.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim dsBetu As DataSet = Nothing
         Dim typBetu As New ProductTypeRecord
         Dim intRtnCs As Integer = -255
@@ -453,7 +453,7 @@ Err_Renamed:
                 GoTo Err_Renamed
             End If
 
-            If intRtn = CommonDefs.Com01Err.Inv Then
+            If intRtn = Com01Def.Com01Err.Inv Then
                 intRtnCs = 15
                 dsBetu.Dispose()
                 dsBetu = Nothing
@@ -503,7 +503,7 @@ Exit_Renamed:
                                   , ByRef PO_Data As ProductTypeRecord _
                                   , ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
-        Dim intRtn As CommonDefs.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim dsHinSyu As DataSet = Nothing
         Dim intRtnCs As Integer = -255
 
@@ -532,7 +532,7 @@ Exit_Renamed:
                 GoTo Err_Renamed
             End If
 
-            If intRtn = CommonDefs.Com01Err.Inv Then
+            If intRtn = Com01Def.Com01Err.Inv Then
                 intRtnCs = 15
                 dsHinSyu.Dispose()
                 dsHinSyu = Nothing
@@ -581,7 +581,7 @@ Exit_Renamed:
                                , ByRef PI_CanCommit As Boolean _
                                , ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
-        Dim intRtn As CommonDefs.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim blnCmt As Boolean = False
         ' Returns 0, -100 on a duplicate code, -115 on a lock conflict and -255 otherwise.
         ' With PI_CanCommit False the INSERT joins the caller's transaction, and nothing is
@@ -627,11 +627,11 @@ Exit_Renamed:
             strSQL &= " INPMAN, "
             strSQL &= " CNTER "
             strSQL &= ") VALUES ("
-            strSQL &= "'" & AppGlobals.gstrKaiCd & "', "                               '会社コード
-            strSQL &= "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Code, False) & "', "                                       '商品種別コード
+            strSQL &= "'" & FK01.gstrKaiCd & "', "                               '会社コード
+            strSQL &= "'" & Com06.Com06_ForSql(PI_AddStruct.Code, False) & "', "                                       '商品種別コード
             strSQL &= "" & PI_AddStruct.Division & ", "                                         '品種分類区分
-            strSQL &= "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Name, False) & "', "            '商品種別名
-            strSQL &= "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.Remarks, False) & "', "            '商品種別略名
+            strSQL &= "'" & Com06.Com06_ForSql(PI_AddStruct.Name, False) & "', "            '商品種別名
+            strSQL &= "'" & Com06.Com06_ForSql(PI_AddStruct.Remarks, False) & "', "            '商品種別略名
             strSQL &= "" & PI_AddStruct.OrderUsage & ", "                                         '採用区分（受注）
             strSQL &= "" & PI_AddStruct.OrderSortKey & ", "                                        '優先順位（受注）
             strSQL &= "" & PI_AddStruct.SIYO_URI & ", "                                         '採用区分（売上）
@@ -645,18 +645,18 @@ Exit_Renamed:
             strSQL &= "" & PI_AddStruct.ProductionUsage & ", "                                         '採用区分（生産）
             strSQL &= "" & PI_AddStruct.JUNJO_PRD & ", "                                        '優先順位（生産）
             If PI_AddStruct.RegisteredDate <> "" Then
-                strSQL &= "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "                                     '登録日時
+                strSQL &= "'" & Com06.Com06_ForSql(PI_AddStruct.RegisteredDate, False) & "', "                                     '登録日時
             Else
-                strSQL &= " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSQL &= " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
             If PI_AddStruct.ModifiedDate <> "" Then
-                strSQL &= "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.ModifiedDate, False) & "', "                                     '最終更新日時
+                strSQL &= "'" & Com06.Com06_ForSql(PI_AddStruct.ModifiedDate, False) & "', "                                     '最終更新日時
             Else
-                strSQL &= " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSQL &= " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
-            strSQL &= "'" & SqlFormatter.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "                             '最終更新者
+            strSQL &= "'" & Com06.Com06_ForSql(PI_AddStruct.INPMAN, False) & "', "                             '最終更新者
             ' A new row always starts at counter 0, whatever CNTER the record holds.
             strSQL &= "0 "                                                       '更新カウンター
             strSQL &= ") "
@@ -664,14 +664,14 @@ Exit_Renamed:
             '追加処理実行
             intRtn = DataAccess.RunSql(strSQL)
             Select Case intRtn
-                Case CommonDefs.Com01Err.PrKeyErr
+                Case Com01Def.Com01Err.PrKeyErr
                     'キー重複
                     PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                     PO_ErrMsg &= "(商品種別マスタ" & ChrW(12288) & "商品種別コード[" & PI_AddStruct.Code & "])"
                     intReturn = -100
                     GoTo Err_Renamed
 
-                Case CommonDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロック中
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     PO_ErrMsg &= "(商品種別マスタ" & ChrW(12288) & "商品種別コード[" & PI_AddStruct.Code & "])"
@@ -728,7 +728,7 @@ Exit_Renamed:
                                , ByRef PI_CanCommit As Boolean _
                                , ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
-        Dim intReturn As CommonDefs.Com01Err
+        Dim intReturn As Com01Def.Com01Err
         Dim blnCmt As Boolean = False
         Dim intRecordCount As Integer
         Dim intRtn As Integer
@@ -762,8 +762,8 @@ Exit_Renamed:
             ' changes them. The code only selects the row.
             strSQL = "UPDATE M62_HIN_SYU" & " SET "
             strSQL &= " HIN_SYU_BNR = " & PI_UpdStruct.Division & ", "           '品種分類区分
-            strSQL &= " HIN_SYU_NM = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Name, False) & "', "     '商品種別名
-            strSQL &= " HIN_SYU_RM = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Remarks, False) & "', "     '商品種別略名
+            strSQL &= " HIN_SYU_NM = '" & Com06.Com06_ForSql(PI_UpdStruct.Name, False) & "', "     '商品種別名
+            strSQL &= " HIN_SYU_RM = '" & Com06.Com06_ForSql(PI_UpdStruct.Remarks, False) & "', "     '商品種別略名
             strSQL &= " SIYO_JYU = " & PI_UpdStruct.OrderUsage & ", "                 '採用区分（受注）
             strSQL &= " JUNJO_JYU = " & PI_UpdStruct.OrderSortKey & ", "               '優先順位（受注）
             strSQL &= " SIYO_URI = " & PI_UpdStruct.SIYO_URI & ", "                 '採用区分（売上）
@@ -777,23 +777,23 @@ Exit_Renamed:
             strSQL &= " SIYO_PRD = " & PI_UpdStruct.ProductionUsage & ", "                 '採用区分（生産）
             strSQL &= " JUNJO_PRD = " & PI_UpdStruct.JUNJO_PRD & ", "               '優先順位（生産）
             If PI_UpdStruct.ModifiedDate <> "" Then
-                strSQL &= " MNT_YMD = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.ModifiedDate, False) & "', "             '最終更新日時
+                strSQL &= " MNT_YMD = '" & Com06.Com06_ForSql(PI_UpdStruct.ModifiedDate, False) & "', "             '最終更新日時
             Else
-                strSQL &= " MNT_YMD = '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSQL &= " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
 
-            strSQL &= " INPMAN = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "                   '最終更新者
+            strSQL &= " INPMAN = '" & Com06.Com06_ForSql(PI_UpdStruct.INPMAN, False) & "', "                   '最終更新者
             ' The counter is raised on the server, so after success the CNTER in the caller's
             ' record is one behind. Re-read the row before another checked update, or
             ' FncLockMyRec reports -100.
             strSQL &= " CNTER = (CNTER + 1) "                                      '更新カウンター
             strSQL &= "WHERE "
-            strSQL &= " HIN_SYU_CD = '" & SqlFormatter.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
-            strSQL &= " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSQL &= " HIN_SYU_CD = '" & Com06.Com06_ForSql(PI_UpdStruct.Code, False) & "' AND "
+            strSQL &= " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             intReturn = DataAccess.RunSql(strSQL, intRecordCount)
             Select Case intReturn
-                Case CommonDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロック中
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg &= "(商品種別マスタ" & ChrW(12288) & "商品種別コード[" & PI_UpdStruct.Code & "])"
@@ -854,7 +854,7 @@ Exit_Renamed:
                                , ByRef PI_CanCommit As Boolean _
                                , ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
-        Dim intRtn As CommonDefs.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim blnCmt As Boolean = False
         Dim intChkRtn As Integer
         ' Returns 0 on success, -105 when the product master uses the type, -150 when already
@@ -906,13 +906,13 @@ Exit_Renamed:
             'WHERE
             strSQL &= "WHERE "
 
-            strSQL &= " HIN_SYU_CD = '" & SqlFormatter.Com06_ForSql(PI_Cd, False) & "' AND "
-            strSQL &= " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSQL &= " HIN_SYU_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
+            strSQL &= " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
 
             intRtn = DataAccess.RunSql(strSQL)
             Select Case intRtn
-                Case CommonDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロック中
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg &= "(商品種別マスタ" & ChrW(12288) & "商品種別コード[" & PI_Cd & "])"
@@ -967,7 +967,7 @@ Exit_Renamed:
                                   , ByRef PO_ErrMsg As String _
                                   , Optional PI_OldCnter As Integer = -1) As Integer
         Dim strSQL As String
-        Dim intReturn As CommonDefs.Com01Err
+        Dim intReturn As Com01Def.Com01Err
         Dim dsHinSyu As DataSet = Nothing
         Dim intRtnCs As Integer = -255
 
@@ -979,21 +979,21 @@ Exit_Renamed:
             ' DELETE free of an interleaved change.
             strSQL = "SELECT CNTER FROM M62_HIN_SYU WITH (UPDLOCK) "      '商品種別マスタ
             strSQL &= "WHERE "
-            strSQL &= " HIN_SYU_CD = '" & SqlFormatter.Com06_ForSql(PI_Cd, False) & "' AND "
-            strSQL &= " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSQL &= " HIN_SYU_CD = '" & Com06.Com06_ForSql(PI_Cd, False) & "' AND "
+            strSQL &= " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             dsHinSyu = New DataSet
             intReturn = DataAccess.ExecuteAdapter(strSQL, dsHinSyu, "")
             Select Case intReturn
                 ' A lock conflict leaves intRtnCs at -255, unlike FncUpdate and FncDelete,
                 ' which return -115 for their own lock conflicts.
-                Case CommonDefs.Com01Err.LockErr
+                Case Com01Def.Com01Err.LockErr
                     'ロック中
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                     PO_ErrMsg &= "(商品種別マスタ" & ChrW(12288) & "商品種別コード[" & PI_Cd & "])"
                     GoTo Err_Renamed
 
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '処理成功
                     If PI_OldCnter <> -1 Then
                         ' Only Rows(0) is read, since code and company are expected to match a
@@ -1017,7 +1017,7 @@ Exit_Renamed:
 
                 ' Inv means no row matched code and company, so the type was removed after the
                 ' caller read it.
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     '他端末で削除されている
                     PO_ErrMsg = "他の端末または他の処理により削除されています。"
                     PO_ErrMsg &= "(商品種別マスタ" & ChrW(12288) & "商品種別コード[" & PI_Cd & "])"
@@ -1063,7 +1063,7 @@ Exit_Renamed:
     Public Function FncDeleteCheck(PI_DelCd As String _
                                     , ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
-        Dim intReturn As CommonDefs.Com01Err
+        Dim intReturn As Com01Def.Com01Err
         Dim dsCheck As DataSet = Nothing
         Dim intCount As Integer
         Dim strTable As String
@@ -1107,8 +1107,8 @@ Exit_Renamed:
                 End Select
 
                 strSQL = ""
-                strSQL = "SELECT HIN_SYU_CD FROM " & strTable & " WHERE HIN_SYU_CD = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' "
-                strSQL &= " AND KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                strSQL = "SELECT HIN_SYU_CD FROM " & strTable & " WHERE HIN_SYU_CD = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' "
+                strSQL &= " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
                 '検索処理実行
                 dsCheck = New DataSet
                 intReturn = DataAccess.ExecuteAdapter(strSQL, dsCheck, "")
@@ -1119,7 +1119,7 @@ Exit_Renamed:
                     Case 0
                         PO_ErrMsg = "この商品種別は" & strMsg & "で使用されているため削除できません(商品種別コード[" & PI_DelCd & "])"
                         GoTo Err_Renamed
-                    Case CommonDefs.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                     Case Else
                         PO_ErrMsg = strMsg & "での使用チェックに失敗しました(商品種別コード[" & PI_DelCd & "])"
                         GoTo Err_Renamed
@@ -1137,11 +1137,11 @@ Exit_Renamed:
             strSQL &= "WHERE "
             ' A product refers to types through seven separate columns, and a match in any of
             ' them blocks the delete.
-            strSQL &= "(HIN_SYU_CD_HTU = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' OR HIN_SYU_CD_SIR = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' OR "
-            strSQL &= " HIN_SYU_CD_JYU = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' OR HIN_SYU_CD_URI = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' OR "
-            strSQL &= " HIN_SYU_CD_NSK = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' OR HIN_SYU_CD_AZK = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "' OR "
-            strSQL &= " HIN_SYU_CD_PRD = '" & SqlFormatter.Com06_ForSql(PI_DelCd, False) & "'  ) AND "
-            strSQL &= " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSQL &= "(HIN_SYU_CD_HTU = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' OR HIN_SYU_CD_SIR = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' OR "
+            strSQL &= " HIN_SYU_CD_JYU = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' OR HIN_SYU_CD_URI = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' OR "
+            strSQL &= " HIN_SYU_CD_NSK = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' OR HIN_SYU_CD_AZK = '" & Com06.Com06_ForSql(PI_DelCd, False) & "' OR "
+            strSQL &= " HIN_SYU_CD_PRD = '" & Com06.Com06_ForSql(PI_DelCd, False) & "'  ) AND "
+            strSQL &= " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             '検索処理実行
             dsCheck = New DataSet
@@ -1150,10 +1150,10 @@ Exit_Renamed:
             Select Case intReturn
                 ' Rows found in the product master refuse the delete with 15, which FncDelete
                 ' turns into -105.
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_ErrMsg = "この商品種別は商品マスタで使用されているため削除できません(商品種別コード[" & PI_DelCd & "])"
                     intRtnCs = 15
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     intRtnCs = 0
                 Case Else
                     PO_ErrMsg = "商品マスタでの使用チェックに失敗しました(商品種別コード[" & PI_DelCd & "])"

@@ -537,11 +537,11 @@ Module BalanceRollover
 
             dsData = New DataSet
             Select Case gcnnMain.ExecuteAdapter(strSQL.ToString(), dsData, "")
-                Case SqlConnectorDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_UrikKin = dsData.Tables(0).Rows(0).Item("URZN_KIN")
                     GetUriZan = 0
                 ' Inv is taken as success, with the balance left at the zero set above.
-                Case SqlConnectorDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     GetUriZan = 0
                 Case Else
                     PO_ErrMsg = "売掛残高の取得に失敗しました"
@@ -652,11 +652,11 @@ Module BalanceRollover
 
             dsData = New DataSet
             Select Case gcnnMain.ExecuteAdapter(strSQL.ToString(), dsData, "")
-                Case SqlConnectorDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     PO_KaikKin = dsData.Tables(0).Rows(0).Item("KAIK_KIN")
                     PO_MihaKin = dsData.Tables(0).Rows(0).Item("MIHA_KIN")
                     GetSirZan_KaikakeMiharai = 0
-                Case SqlConnectorDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     GetSirZan_KaikakeMiharai = 0
                 Case Else
                     PO_ErrMsg = "買掛残高・未払残高の取得に失敗しました"
@@ -977,7 +977,7 @@ Module BalanceRollover
                         ByRef PO_ErrMsg As String) As Integer
 
         GetSimeYmd_Seq = -255
-        Dim intCode As SqlConnectorDefs.Com01Err
+        Dim intCode As Com01Def.Com01Err
         Dim strSQL As New StringBuilder
         Dim strErrMsg As String = ""
         Dim dsData As DataSet = Nothing
@@ -1010,7 +1010,7 @@ Module BalanceRollover
             dsData = New DataSet
             intCode = gcnnMain.ExecuteAdapter(strSQL.ToString, dsData, "")
             Select Case intCode
-                Case SqlConnectorDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     For i As Integer = 0 To dsData.Tables(0).Rows.Count - 1
                         udeSeqskSime.Initialize()
                         udeSeqskSime.CustomerCode = CStr(dsData.Tables(0).Rows(i).Item("SEQSK_CD")).Trim()
@@ -1020,7 +1020,7 @@ Module BalanceRollover
                     GetSimeYmd_Seq = 0
                 ' Inv is treated as success with an empty list, so SetSeqskZan carries on with
                 ' per-invoice customers only.
-                Case SqlConnectorDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     GetSimeYmd_Seq = 0
                 Case Else
                     ' This case has no Exit Try. The function still returns -255, with the message
@@ -1055,7 +1055,7 @@ Module BalanceRollover
                         ByRef PO_ErrMsg As String) As Integer
 
         GetSimeYmd_Sih = -255
-        Dim intCode As SqlConnectorDefs.Com01Err
+        Dim intCode As Com01Def.Com01Err
         Dim strSQL As New StringBuilder
         Dim strErrMsg As String = ""
         Dim dsData As DataSet = Nothing
@@ -1085,7 +1085,7 @@ Module BalanceRollover
             dsData = New DataSet
             intCode = gcnnMain.ExecuteAdapter(strSQL.ToString, dsData, "")
             Select Case intCode
-                Case SqlConnectorDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     For i As Integer = 0 To dsData.Tables(0).Rows.Count - 1
                         udeSihskSime.Initialize()
                         udeSihskSime.SupplierCode = CStr(dsData.Tables(0).Rows(i).Item("SIHSK_CD")).Trim()
@@ -1094,7 +1094,7 @@ Module BalanceRollover
                     Next
                     GetSimeYmd_Sih = 0
                 ' Inv is treated as success with an empty list.
-                Case SqlConnectorDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     GetSimeYmd_Sih = 0
                 Case Else
                     PO_ErrMsg = "マスタの締日の取得に失敗しました" & vbCrLf & strErrMsg

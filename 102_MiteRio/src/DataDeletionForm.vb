@@ -31,7 +31,7 @@ Public Class DataDeletionForm
             Me.Text = lblFrmTitle.Text
 
             ' Without permission, the year list is never loaded and the form is aborted.
-            If AppContext.FK01_Kengen_CanExecute(-1) = False Then
+            If FK01.FK01_Kengen_CanExecute(-1) = False Then
                 strErr = "データ削除処理の実行権限がありません。"
                 Exit Try
             End If
@@ -41,24 +41,24 @@ Public Class DataDeletionForm
             strSQL = strSQL & "SELECT SETL_YMD,FROM_YMD,TO_YMD FROM C02_HANB_NDO"
             ' Single quotes are doubled because the company code is put straight into the SQL
             ' literal.
-            strSQL = strSQL & " WHERE KAISYA_CD='" & Replace(AppContext.gstrKaiCd, "'", "''") & "' ORDER BY SETL_YMD"
+            strSQL = strSQL & " WHERE KAISYA_CD='" & Replace(FK01.gstrKaiCd, "'", "''") & "' ORDER BY SETL_YMD"
             ds2 = New DataSet
             ' A query failure only records the message, which the Finally block reports.
-            If AppContext.gcnnMain.ExecuteAdapter(strSQL, ds2, "") <> 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL, ds2, "") <> 0 Then
                 strErr = "販売年度の取得に失敗しました"
             End If
 
             ' Cutoff is three years before the working closing date; for example, a working date
             ' of 2024/03/31 gives 20210331 before the DDto99 conversion.
-            Dim strSagymYmd As String = Format(CDate(DateConverter.Com06_DayFmt(DateConverter.Com06_99toDD(AppContext.gstrSetlYmd))).AddYears(-3), "yyyyMMdd") '作業中の年月日から3年前
-            strSagymYmd = DateConverter.Com06_DDto99(strSagymYmd)
+            Dim strSagymYmd As String = Format(CDate(Com06.Com06_DayFmt(Com06.Com06_99toDD(FK01.gstrSetlYmd))).AddYears(-3), "yyyyMMdd") '作業中の年月日から3年前
+            strSagymYmd = Com06.Com06_DDto99(strSagymYmd)
             For i As Integer = 0 To ds2.Tables(0).Rows.Count - 1
-                Dim strDelSetlYmd As String = DateConverter.Com06_DDto99(ds2.Tables(0).Rows(i)("SETL_YMD").ToString)
+                Dim strDelSetlYmd As String = Com06.Com06_DDto99(ds2.Tables(0).Rows(i)("SETL_YMD").ToString)
                 ' This is a string comparison, since Option Strict is Off and both sides are
                 ' strings, so both must be in the same fixed-width form. Only closing dates
                 ' strictly before the cutoff are offered.
                 If strSagymYmd > strDelSetlYmd Then
-                    cboDelNend.AddList(DateConverter.Com06_DayFmt(DateConverter.Com06_99toDD(strDelSetlYmd)), "")
+                    cboDelNend.AddList(Com06.Com06_DayFmt(Com06.Com06_99toDD(strDelSetlYmd)), "")
                 End If
             Next
             ' With no eligible year, a single blank entry keeps SelectedIndex 0 valid. SubF5Syori
@@ -109,24 +109,24 @@ Public Class DataDeletionForm
 
             ' On a negative result, fl_normal_end stays False, so the Finally block switches to
             ' InitErr and hides the input panel.
-            If AppContext.FK01_UpdateActivePG(AppContext.gstrPgID, Me.Handle, strErr) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErr) < 0 Then
                 Exit Try
             End If
 
-            If AppContext.gcnnMain.m_DBServerFl = SqlConnectorDefs.genmDBServerFl.Cloud Then
+            If FK01.gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
                 lblInfo.Text = "現時点のデータベースのバックアップが必要な場合はサンプル社まで連絡してください。" + vbCrLf + "有償対応となります。"
 
             Else
                 lblInfo.Text = "当処理実行前に、[システム管理]→[データベースバックアップ]にて" + vbCrLf + "バックアップファイルを作成してください。"
 
             End If
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F5, BaseForm.SyoriBtnState.CanUse)
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F6, BaseForm.SyoriBtnState.OutOfUse)
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F7, BaseForm.SyoriBtnState.OutOfUse)
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F8, BaseForm.SyoriBtnState.OutOfUse)
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F9, BaseForm.SyoriBtnState.OutOfUse)
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F10, BaseForm.SyoriBtnState.OutOfUse)
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F11, BaseForm.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
             fl_normal_end = True
 
@@ -170,15 +170,15 @@ Public Class DataDeletionForm
 
             'ウィンドウの状態を保存する
             '   通常＝0、最小化＝1、最大化＝2
-            IniFileStore.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
             'ウィンドウの左上角のX座標
-            IniFileStore.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
             'ウィンドウの左上角のY座標
-            IniFileStore.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
             'ウィンドウの幅
-            IniFileStore.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
             'ウィンドウの高さ
-            IniFileStore.Com05_IniSet(AppContext.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
         Catch ex As Exception
         Finally
@@ -193,11 +193,11 @@ Public Class DataDeletionForm
 
         Try
             'グローバル変数初期化
-            AppContext.gunyINP_MIN_YMD = ""
-            AppContext.gunyINP_MAX_YMD = ""
-            AppContext.gunyINP_MIN_YMD_JYUHTU = ""
-            AppContext.gunyINP_MAX_YMD_JYUHTU = ""
-            AppContext.gunyRIREKI_KBN = AppDefinitions.genmRirekiKbn.No
+            FK01.gunyINP_MIN_YMD = ""
+            FK01.gunyINP_MAX_YMD = ""
+            FK01.gunyINP_MIN_YMD_JYUHTU = ""
+            FK01.gunyINP_MAX_YMD_JYUHTU = ""
+            FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.No
 
             ' This also catches the blank placeholder entry added when no year is eligible.
             If Trim(cboDelNend.Text) = "" Then
@@ -224,7 +224,7 @@ Public Class DataDeletionForm
 
                 ' The log entry is written before the transaction starts, so a logged run may
                 ' still end in a rollback.
-                AppContext.FK01_WriteOpeLog("実行", "決算年月日: " & cboDelNend.Text.Replace("/", ""))
+                FK01.FK01_WriteOpeLog("実行", "決算年月日: " & cboDelNend.Text.Replace("/", ""))
 
             End With
 
@@ -233,18 +233,18 @@ Public Class DataDeletionForm
 
             ' The combo text loses its slashes; for example, 2021/03/31 becomes 20210331.
             m_DelSetlYmd = cboDelNend.Text.Replace("/", "")
-            m_DelSetlYmdWeek = DateConverter.GetWeekDay(CDate(cboDelNend.Text))
+            m_DelSetlYmdWeek = Com06.GetWeekDay(CDate(cboDelNend.Text))
 
             ' blnTrans is set only after BeginTrans succeeds, so the Finally block rolls back only
             ' a transaction that actually started.
-            If AppContext.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> 0 Then
                 strErr = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
             blnTrans = True
 
             '残高設定 *********************************************************
-            m_frmSyori = New ProgressForm(DirectCast(Me, Form), True, New String() {"残高設定中"})
+            m_frmSyori = New FRM_COM09_001(DirectCast(Me, Form), True, New String() {"残高設定中"})
             ' The bar counts three balance steps; the third is reached only when inventory
             ' balances run.
             m_frmSyori.SetBarValue(3, 0, 0)
@@ -261,7 +261,7 @@ Public Class DataDeletionForm
             m_frmSyori.SetBarValue(3, 0, 2)
 
             '在庫日次残高
-            If m_DelSetlYmd > AppContext.gunyZAIKO_KAISI_YMD Then          '削除下限日付＞在庫開始年月日なら実行
+            If m_DelSetlYmd > FK01.gunyZAIKO_KAISI_YMD Then          '削除下限日付＞在庫開始年月日なら実行
                 If SetZaikoZan(strErr) <> 0 Then Exit Try
                 m_frmSyori.SetBarValue(3, 0, 3)
             End If
@@ -274,7 +274,7 @@ Public Class DataDeletionForm
             '************************************************************************
 
             For Each strTable As String In New String() {"受注", "見積", "売上", "入金", "発注", "仕入", "支払", "入出庫", "生産"}
-                m_frmSyori = New ProgressForm(DirectCast(Me, Form), True, New String() {"データ削除 " & strTable})
+                m_frmSyori = New FRM_COM09_001(DirectCast(Me, Form), True, New String() {"データ削除 " & strTable})
                 m_frmSyori.SetBarValue(1, 0, 1)
                 m_frmSyori.CountUp(0)
 
@@ -293,7 +293,7 @@ Public Class DataDeletionForm
 
             ' blnTrans is cleared right after Commit so the Finally block does not roll back
             ' committed work.
-            AppContext.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             blnTrans = False
 
             MessageBox.Show("データを削除しました。", "データ削除処理", MessageBoxButtons.OK,
@@ -322,7 +322,7 @@ Public Class DataDeletionForm
             End Try
 
             If blnTrans = True Then
-                AppContext.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 blnTrans = False
             End If
 
@@ -367,23 +367,23 @@ Public Class DataDeletionForm
             Select Case PI_Mode
                 Case MyMode.InitErr
                     pnl1.Visible = False
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F5, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F6, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F7, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F8, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F9, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F10, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F11, BaseForm.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.Init
                     pnl1.Visible = True
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F5, BaseForm.SyoriBtnState.CanUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F6, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F7, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F8, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F9, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F10, BaseForm.SyoriBtnState.OutOfUse)
-                    SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F11, BaseForm.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
                 Case Else
                     'ありえない
                     strErr = "入力パラメータが不正です。" _

@@ -39,14 +39,14 @@ Module DenpyoDeleter
 
             ' Raises the shared SQL timeout before the long deletes. This module never sets it
             ' back, so the value stays after return.
-            SqlConnectorDefs.C_sqlTimeout = 1800
+            Com01Def.C_sqlTimeout = 1800
 
             strSQL.Length = 0
             ' The work table is emptied for all companies and kinds before a run. Numbers left by
             ' an earlier run cannot widen this delete.
             strSQL.AppendLine("DELETE FROM WC30_DEL_DENPYO ")
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除ワークの更新に失敗しました"
                 Return iRet
             End If
@@ -128,7 +128,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsUri = New CLS_D11_Uri(AppContext.gcnnMain)
+            m_clsUri = New CLS_D11_Uri(FK01.gcnnMain)
 
             If InsertDelWK_Uri(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -161,12 +161,12 @@ Module DenpyoDeleter
                     Case "R31_SOUKO_HIN"
                         strSQL.AppendLine("URI.DEN_BNR_CD ='5' AND  ")
                 End Select
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("URI.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("URI.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "売上ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -201,7 +201,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsJyu = New CLS_D06_Jyu(AppContext.gcnnMain)
+            m_clsJyu = New CLS_D06_Jyu(FK01.gcnnMain)
 
             If InsertDelWK_Jyu(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -216,12 +216,12 @@ Module DenpyoDeleter
                 strSQL.AppendLine("WK.DATA_NO = JYU.JDATA_NO AND  ")
 
 
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("JYU.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("JYU.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "受注ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -256,7 +256,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsMit = New CLS_D01_Mit(AppContext.gcnnMain)
+            m_clsMit = New CLS_D01_Mit(FK01.gcnnMain)
 
             If InsertDelWK_Mit(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -268,12 +268,12 @@ Module DenpyoDeleter
                 strSQL.AppendLine("LEFT JOIN WC30_DEL_DENPYO AS WK ON ")
                 strSQL.AppendLine("WK.DEN_BNR_CD ='C' AND  ")              '% 2013/07/05
                 strSQL.AppendLine("WK.DATA_NO = MIT.MDATA_NO AND  ")
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("MIT.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("MIT.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "見積ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -312,7 +312,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsSir = New CLS_D31_Sir(AppContext.gcnnMain)
+            m_clsSir = New CLS_D31_Sir(FK01.gcnnMain)
 
             If InsertDelWK_Sir(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -339,12 +339,12 @@ Module DenpyoDeleter
                     Case "R31_SOUKO_HIN"
                         strSQL.AppendLine("SIR.DEN_BNR_CD ='1' AND  ")
                 End Select
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("SIR.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("SIR.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "仕入ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -379,7 +379,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsHtu = New CLS_D21_Htu(AppContext.gcnnMain)
+            m_clsHtu = New CLS_D21_Htu(FK01.gcnnMain)
 
             If InsertDelWK_Htu(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -390,12 +390,12 @@ Module DenpyoDeleter
                 strSQL.AppendLine("LEFT JOIN WC30_DEL_DENPYO AS WK ON ")
                 strSQL.AppendLine("WK.DEN_BNR_CD ='0' AND  ")              '% 2013/07/05
                 strSQL.AppendLine("WK.DATA_NO = HTU.HDATA_NO AND  ")
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("HTU.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("HTU.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "発注ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -430,7 +430,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsNsk = New CLS_D41_Nsk(AppContext.gcnnMain)
+            m_clsNsk = New CLS_D41_Nsk(FK01.gcnnMain)
 
             If InsertDelWK_Nsk(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -447,12 +447,12 @@ Module DenpyoDeleter
                         strSQL.AppendLine("NSK.DEN_BNR_CD ='7' AND  ")
                 End Select
 
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("NSK.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("NSK.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "入出庫ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -488,7 +488,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsPrd = New CLS_D61_Prd(AppContext.gcnnMain)
+            m_clsPrd = New CLS_D61_Prd(FK01.gcnnMain)
 
             If InsertDelWK_Prd(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -501,12 +501,12 @@ Module DenpyoDeleter
                 strSQL.AppendLine("WK.DEN_BNR_CD ='A' AND  ")              '% 2013/07/05
                 strSQL.AppendLine("WK.DATA_NO = PRD.DATA_NO AND  ")
 
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("PRD.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("PRD.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "生産ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -531,7 +531,7 @@ Module DenpyoDeleter
 #Region "[入金ﾃﾞｰﾀ削除]"
     Private Function DelNykData(ByRef PO_ErrMsg As String) As Integer
         Dim iRet As Integer = -255
-        Dim dba As SqlConnectorDefs.Com01Err
+        Dim dba As Com01Def.Com01Err
 
         Dim dsNyk As DataSet = Nothing
 
@@ -546,7 +546,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsNyk = New CLS_D71_Nyk(AppContext.gcnnMain)
+            m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
 
             If InsertDelWK_Nyk(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -573,14 +573,14 @@ Module DenpyoDeleter
                         strSQL.AppendLine("NYK.DEN_BNR_CD ='6' AND  ")
                 End Select
 
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("NYK.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("NYK.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                dba = AppContext.gcnnMain.RunSql(strSQL.ToString, 0)
+                dba = FK01.gcnnMain.RunSql(strSQL.ToString, 0)
 
-                If dba <> SqlConnectorDefs.Com01Err.Ok Then
+                If dba <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "入金ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -595,14 +595,14 @@ Module DenpyoDeleter
             strSQL.AppendLine("DATA_NO ")
             strSQL.AppendLine("FROM D71_NYUKN_HD  ")
             strSQL.AppendLine("WHERE DEN_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
-            strSQL.AppendLine("KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "'  ")
+            strSQL.AppendLine("KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "'  ")
 
             dsNyk = New DataSet
-            dba = AppContext.gcnnMain.ExecuteAdapter(strSQL.ToString, dsNyk, "")
+            dba = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, dsNyk, "")
             Select Case dba
                 ' Inv is handled like Ok. Any other result sets the message and leaves iRet at
                 ' -255.
-                Case SqlConnectorDefs.Com01Err.Ok, SqlConnectorDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     For i As Integer = 0 To dsNyk.Tables(0).Rows.Count - 1
                         m_clsNyk.m_Joken.Initialize()
                         ' Each header number is set as FuriOyaDataNo. Every slip GetDenpyoLst
@@ -666,7 +666,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsSha = New CLS_D81_Sha(AppContext.gcnnMain)
+            m_clsSha = New CLS_D81_Sha(FK01.gcnnMain)
 
             If InsertDelWK_Sha(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -678,12 +678,12 @@ Module DenpyoDeleter
                 strSQL.AppendLine("LEFT JOIN WC30_DEL_DENPYO AS WK ON ")
                 strSQL.AppendLine("WK.DEN_BNR_CD ='3' AND  ")              '% 2013/07/05
                 strSQL.AppendLine("WK.DATA_NO = SHA.DATA_NO AND  ")
-                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("WK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
                 strSQL.AppendLine("WHERE  ")
                 strSQL.AppendLine("WK.DATA_NO IS NOT NULL AND  ")
-                strSQL.AppendLine("SHA.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+                strSQL.AppendLine("SHA.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
-                If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+                If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "支払ﾃﾞｰﾀの削除に失敗しました" & strTableName(i)
                     Return iRet
                 End If
@@ -724,7 +724,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT  ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'5',  ")  'DEN_BNR_CD 売上 2013/07/05
             strSQL.AppendLine("HD.DATA_NO  ")
             strSQL.AppendLine("FROM D11_URI_HD AS HD  ")
@@ -732,22 +732,22 @@ Module DenpyoDeleter
             strSQL.AppendLine("ZAN.SEQSK_CD = HD.SEQSK_CD AND  ")
             strSQL.AppendLine("ZAN.KAISYA_CD = HD.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' AND  ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' AND  ")
             ' ZAN is an outer join, so a slip whose customer has no M63 row compares against NULL.
             ' That test is never true, and such a slip is never listed. A slip qualifies only once
             ' its closing date is on or before ST_SEZN_YMD.
             strSQL.AppendLine("HD.SIME_YMD <= ZAN.ST_SEZN_YMD AND  ")
 
             '2020/03/03 在庫確定日=nyTaxとした時、入荷日、引渡日で締をみるように修正
-            If AppContext.gunyZAIKO_KJN = AppDefinitions.StockBasisKind.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
                 ' The cutoff here passes through Com06_DDto99, while the quote, stock and
                 ' production listings compare m_DelSetlYmd as it stands.
-                strSQL.AppendLine("HD.HAIT_YMD <= '" & EscapeSql(DateConverter.Com06_DDto99(m_DelSetlYmd)) & "' ")
+                strSQL.AppendLine("HD.HAIT_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
             Else
-                strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(DateConverter.Com06_DDto99(m_DelSetlYmd)) & "' ")
+                strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
             End If
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（売上）"
                 Return iRet
             End If
@@ -781,7 +781,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT DISTINCT  ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'C',  ")
             strSQL.AppendLine("HD.MDATA_NO  ")
             strSQL.AppendLine("FROM  ")
@@ -793,10 +793,10 @@ Module DenpyoDeleter
             strSQL.AppendLine("BD.KAISYA_CD = HD.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（見積）"
                 Return iRet
             End If
@@ -834,7 +834,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'4',  ") ' 受注 2013/07/05
             strSQL.AppendLine("HD.JDATA_NO ")
             strSQL.AppendLine("FROM D06_JYU_HD AS HD ")
@@ -846,11 +846,11 @@ Module DenpyoDeleter
             strSQL.AppendLine("SELECT DISTINCT JDATA_NO FROM D07_JYU_BD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("SYUKKA_FL <>" & 1 & " AND ")
-            strSQL.AppendLine("LINE_NO < " & AppContext.gunyTAX_LAST_LINE_NO & " AND ")   '2013/04/08
-            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")                          '受注明細データの存在チェック
+            strSQL.AppendLine("LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")   '2013/04/08
+            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")                          '受注明細データの存在チェック
             strSQL.AppendLine(") AS BD ON  ")
             strSQL.AppendLine("HD.JDATA_NO =BD.JDATA_NO and ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
             strSQL.AppendLine("LEFT JOIN( ")
             strSQL.AppendLine("SELECT ")
             strSQL.AppendLine("SEQSK_CD, ")
@@ -862,18 +862,18 @@ Module DenpyoDeleter
             strSQL.AppendLine("FROM D11_URI_HD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("JDATA_NO <>0 AND ")
-            strSQL.AppendLine("KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
             strSQL.AppendLine("GROUP BY  ")
             strSQL.AppendLine("SEQSK_CD,JDATA_NO ")
             strSQL.AppendLine(") AS D11 ON ")
             strSQL.AppendLine("D11.JDATA_NO = HD.JDATA_NO AND  ")
-            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
             strSQL.AppendLine("LEFT JOIN M63_SEQSK_ZAN AS M63 ON  ")
             strSQL.AppendLine("M63.SEQSK_CD = D11.SEQSK_CD AND  ")
-            strSQL.AppendLine("M63.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "'  ")
+            strSQL.AppendLine("M63.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "'  ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND ")
-            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' AND ")
+            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' AND ")
             ' D11 and M63 are outer joins, but comparing their columns here drops every order
             ' whose row is missing. An order with no sales slip is never listed, and neither is
             ' one whose customer has no M63 row. The test runs per customer row from D11. An order
@@ -884,7 +884,7 @@ Module DenpyoDeleter
             ' does not hold an order back.
             strSQL.AppendLine("BD.JDATA_NO IS NULL ")   '受注明細データの存在チェック
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（受注）"
                 Return iRet
             End If
@@ -918,7 +918,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT  ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'1',  ")  '仕入 2013/07/05
             strSQL.AppendLine("HD.DATA_NO  ")
             strSQL.AppendLine("FROM D31_SIR_HD AS HD  ")
@@ -926,19 +926,19 @@ Module DenpyoDeleter
             strSQL.AppendLine("ZAN.SIHSK_CD = HD.SIHSK_CD AND  ")
             strSQL.AppendLine("ZAN.KAISYA_CD = HD.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' AND  ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' AND  ")
             ' Same rule against the supplier's M64 row: a slip with no M64 row is never listed.
             ' Otherwise its closing date must be on or before ST_SHZN_YMD.
             strSQL.AppendLine("HD.SIME_YMD <= ZAN.ST_SHZN_YMD AND  ")
 
             '2020/03/03 在庫確定日=nyTaxとした時、入荷日、引渡日で締をみるように修正
-            If AppContext.gunyZAIKO_KJN = AppDefinitions.StockBasisKind.HaitYmd Then
-                strSQL.AppendLine("HD.HAIT_YMD <= '" & EscapeSql(DateConverter.Com06_DDto99(m_DelSetlYmd)) & "' ")
+            If FK01.gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
+                strSQL.AppendLine("HD.HAIT_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
             Else
-                strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(DateConverter.Com06_DDto99(m_DelSetlYmd)) & "' ")
+                strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
             End If
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（仕入）"
                 Return iRet
             End If
@@ -976,7 +976,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'0',  ") '発注  2013/07/05
             strSQL.AppendLine("HD.HDATA_NO ")
             strSQL.AppendLine("FROM D21_HTU_HD AS HD ")
@@ -985,11 +985,11 @@ Module DenpyoDeleter
             strSQL.AppendLine("SELECT DISTINCT HDATA_NO FROM D22_HTU_BD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("NYUUKA_FL <>" & 1 & " AND ")
-            strSQL.AppendLine("LINE_NO < " & AppContext.gunyTAX_LAST_LINE_NO & " AND ")   '2013/04/08
-            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")                          '発注明細データの存在チェック
+            strSQL.AppendLine("LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")   '2013/04/08
+            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")                          '発注明細データの存在チェック
             strSQL.AppendLine(") AS BD ON  ")
             strSQL.AppendLine("HD.HDATA_NO =BD.HDATA_NO and ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
             strSQL.AppendLine("LEFT JOIN( ")
             strSQL.AppendLine("SELECT ")
             strSQL.AppendLine("SIHSK_CD, ")
@@ -1000,18 +1000,18 @@ Module DenpyoDeleter
             strSQL.AppendLine("FROM D31_SIR_HD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("HDATA_NO <>0 AND ")
-            strSQL.AppendLine("KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
             strSQL.AppendLine("GROUP BY  ")
             strSQL.AppendLine("SIHSK_CD,HDATA_NO ")
             strSQL.AppendLine(") AS D31 ON ")
             strSQL.AppendLine("D31.HDATA_NO = HD.HDATA_NO AND  ")
-            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' ")
             strSQL.AppendLine("LEFT JOIN M64_SIHSK_ZAN AS M64 ON  ")
             strSQL.AppendLine("M64.SIHSK_CD = D31.SIHSK_CD AND  ")
-            strSQL.AppendLine("M64.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "'  ")
+            strSQL.AppendLine("M64.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "'  ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND ")
-            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(AppContext.gstrKaiCd) & "' AND ")
+            strSQL.AppendLine("HD.KAISYA_CD ='" & EscapeSql(FK01.gstrKaiCd) & "' AND ")
             ' Same as the order listing: an order with no purchase slip, or whose supplier has no
             ' M64 row, gets NULL here and is never listed. Each supplier row from D31 is tested
             ' separately.
@@ -1019,7 +1019,7 @@ Module DenpyoDeleter
             ' Keeps only orders with no line below gunyTAX_LAST_LINE_NO whose NYUUKA_FL differs
             ' from 1. A NULL flag does not count as open.
             strSQL.AppendLine("BD.HDATA_NO IS NULL ")   '発注明細データの存在チェック
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（発注）"
                 Return iRet
             End If
@@ -1053,7 +1053,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT DISTINCT  ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'7',  ")  '入出庫 2013/07/05
             strSQL.AppendLine("HD.DATA_NO  ")
             strSQL.AppendLine("FROM  ")
@@ -1065,10 +1065,10 @@ Module DenpyoDeleter
             strSQL.AppendLine("BD.KAISYA_CD = HD.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（入出庫）"
                 Return iRet
             End If
@@ -1105,7 +1105,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT DISTINCT  ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'A',  ")  '生産 2013/07/05
             strSQL.AppendLine("HD.DATA_NO  ")
             strSQL.AppendLine("FROM  ")
@@ -1116,9 +1116,9 @@ Module DenpyoDeleter
             '登録伝票
             strSQL.AppendLine("SELECT * FROM D61_PRD_HD  ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("PRD_STATE = " & AppDefinitions.genmPrdStt.Touroku & " AND ")
+            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdStt.Touroku & " AND ")
             strSQL.AppendLine("DEN_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
-            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
             ' Each branch filters a different PRD_STATE, so one slip falls in at most one branch
             ' and UNION ALL adds no repeats.
@@ -1126,17 +1126,17 @@ Module DenpyoDeleter
             '製造中伝票
             strSQL.AppendLine("SELECT * FROM D61_PRD_HD  ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("PRD_STATE = " & AppDefinitions.genmPrdStt.Seizou & " AND ")
+            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdStt.Seizou & " AND ")
             strSQL.AppendLine("START_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
-            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
             strSQL.AppendLine("UNION ALL ")
             '完成伝票
             strSQL.AppendLine("SELECT * FROM D61_PRD_HD  ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("PRD_STATE = " & AppDefinitions.genmPrdStt.Kansei & " AND ")
+            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdStt.Kansei & " AND ")
             strSQL.AppendLine("END_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
-            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' ")
+            strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
             strSQL.AppendLine(") AS HD ")
             ' The detail join only multiplies rows. DISTINCT reduces them to one per slip.
@@ -1147,7 +1147,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("HD.DATA_NO ")
 
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（生産）"
                 Return iRet
             End If
@@ -1184,7 +1184,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT  ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'6',  ") '入金 2013/07/05
             strSQL.AppendLine("HD.DATA_NO  ")
             strSQL.AppendLine("FROM D71_NYUKN_HD AS HD  ")
@@ -1192,15 +1192,15 @@ Module DenpyoDeleter
             strSQL.AppendLine("ZAN.SEQSK_CD = HD.SEQSK_CD AND  ")
             strSQL.AppendLine("ZAN.KAISYA_CD = HD.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' AND  ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' AND  ")
             ' Receipts are limited by the customer's M63 row as sales are. No M63 row means the
             ' receipt is never listed.
             strSQL.AppendLine("HD.SIME_YMD <= ZAN.ST_SEZN_YMD AND  ")
             ' Receipts are cut off by closing date alone. gunyZAIKO_KJN does not switch the column
             ' here as it does for sales and purchases.
-            strSQL.AppendLine("HD.SIME_YMD <= '" & EscapeSql(DateConverter.Com06_DDto99(m_DelSetlYmd)) & "' ")
+            strSQL.AppendLine("HD.SIME_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（入金）"
                 Return iRet
             End If
@@ -1237,7 +1237,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("INSERT INTO WC30_DEL_DENPYO  " _
                               & " ")
             strSQL.AppendLine("SELECT  ")
-            strSQL.AppendLine("'" & EscapeSql(AppContext.gstrKaiCd) & "',  ")   'KAISYA_CD
+            strSQL.AppendLine("'" & EscapeSql(FK01.gstrKaiCd) & "',  ")   'KAISYA_CD
             strSQL.AppendLine("'3',  ")  '支払 2013/07/05
             strSQL.AppendLine("HD.DATA_NO  ")
             strSQL.AppendLine("FROM D81_SHA_HD AS HD  ")
@@ -1245,13 +1245,13 @@ Module DenpyoDeleter
             strSQL.AppendLine("ZAN.SIHSK_CD = HD.SIHSK_CD AND  ")
             strSQL.AppendLine("ZAN.KAISYA_CD = HD.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(AppContext.gstrKaiCd) & "' AND  ")
+            strSQL.AppendLine("HD.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' AND  ")
             ' Payments follow the supplier's M64 row. No M64 row means the payment is never
             ' listed, and the cutoff is again on SIME_YMD only.
             strSQL.AppendLine("HD.SIME_YMD <= ZAN.ST_SHZN_YMD AND  ")
-            strSQL.AppendLine("HD.SIME_YMD <= '" & EscapeSql(DateConverter.Com06_DDto99(m_DelSetlYmd)) & "' ")
+            strSQL.AppendLine("HD.SIME_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
 
-            If AppContext.gcnnMain.RunSql(strSQL.ToString, 0) <> SqlConnectorDefs.Com01Err.Ok Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "削除対象ワークの更新に失敗しました（支払）"
                 Return iRet
             End If

@@ -128,7 +128,7 @@ Module InventoryBalanceModule
             ' This WHERE test on the left-joined M52 makes items with no M52_HIN row drop out,
             ' because NULL <> x is not true. JIKA_KISYA items are also left out.
             SQL.AppendLine("M52.TANA_HOU <> " & genmTanaHou.JIKA_KISYA & " AND ")
-            If gunyZAIKO_KJN = AppDefinitions.StockBasisKind.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
                 ' Both bounds are inclusive. When gunyZAIKO_KAISI_YMD holds the stored start date,
                 ' the opening rows from the last run are dated on it and are included here.
                 SQL.AppendLine("R31.INOUT_YMD >= '" & gunyZAIKO_KAISI_YMD & "' AND ")
@@ -351,7 +351,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("UPDATE WC30_ZAIKO SET")
             SQL.AppendLine(" LSR_TANKA = ")
 
-            If gunyCALC_LAST_SIR_TNK = AppDefinitions.genmCalcLastSirTnk.CalcTnk Then
+            If gunyCALC_LAST_SIR_TNK = FKDef.genmCalcLastSirTnk.CalcTnk Then
                 ' For example, ZEIOFF 1000 + HAIFU_KIN 200 over SUR 4 gives 300. When SUR is 0,
                 ' HAIFU_TANKA is used instead of dividing.
                 SQL.AppendLine(" (CASE WHEN SB.SUR = 0 THEN SB.HAIFU_TANKA ELSE ")
@@ -366,7 +366,7 @@ Module InventoryBalanceModule
 
             SQL.AppendLine(" LSR_JUR_TANKA = ")
 
-            If gunyCALC_LAST_SIR_TNK = AppDefinitions.genmCalcLastSirTnk.CalcTnk Then
+            If gunyCALC_LAST_SIR_TNK = FKDef.genmCalcLastSirTnk.CalcTnk Then
                 ' When JUR is 0, this falls back to HAIFU_TANKA, the same column as the SUR
                 ' branch.
                 SQL.AppendLine(" (CASE WHEN SB.JUR = 0 THEN SB.HAIFU_TANKA ELSE ")
@@ -567,7 +567,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("M52.HIN_CD = R31.HIN_CD AND  ")
             SQL.AppendLine("M52.KAISYA_CD = R31.KAISYA_CD ")
             SQL.AppendLine("WHERE  ")
-            If gunyZAIKO_KJN = AppDefinitions.StockBasisKind.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
                 SQL.AppendLine("R31.INOUT_YMD >= '" & gunyZAIKO_KAISI_YMD & "' AND ")
                 SQL.AppendLine("R31.INOUT_YMD <= '" & m_DelSetlYmd & "' AND  ")
             Else
@@ -631,7 +631,7 @@ Module InventoryBalanceModule
     '在庫残の再作成
     Private Function ReCreateZaikoZan(ByRef PO_ErrMsg As String) As Integer
 
-        Dim RR As SqlConnectorDefs.Com01Err
+        Dim RR As Com01Def.Com01Err
         Dim SQL As New System.Text.StringBuilder(128)
 
         ReCreateZaikoZan = -255
@@ -646,7 +646,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("DELETE FROM R31_SOUKO_HIN WHERE DEN_BNR_CD = 0 AND DATA_NO = 0 AND DENKU_CD ='' AND  KAISYA_CD ='" & gstrKaiCd & "'")
             RR = gcnnMain.RunSql(SQL.ToString, 0)
             If RR < 0 Then
-                If RR = SqlConnectorDefs.Com01Err.LockErr Then
+                If RR = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末または自端末で処理中のため、既存在庫登録データの削除に失敗しました。"
                 Else
                     PO_ErrMsg = "既存在庫登録データの削除に失敗しました。"
@@ -726,9 +726,9 @@ Module InventoryBalanceModule
 
                 RR = gcnnMain.RunSql(SQL.ToString, 0)
                 If RR < 0 Then
-                    If RR = SqlConnectorDefs.Com01Err.PrKeyErr Then
+                    If RR = Com01Def.Com01Err.PrKeyErr Then
                         PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                    ElseIf RR = SqlConnectorDefs.Com01Err.LockErr Then
+                    ElseIf RR = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     Else
                         PO_ErrMsg = "在庫登録データの追加に失敗しました。"
@@ -747,7 +747,7 @@ Module InventoryBalanceModule
     '在庫残LOT名称の作成
     Private Function SetZaiko_LOT(ByRef PO_ErrMsg As String) As Integer
 
-        Dim RR As SqlConnectorDefs.Com01Err
+        Dim RR As Com01Def.Com01Err
         Dim SQL As New System.Text.StringBuilder(128)
 
         SetZaiko_LOT = -255
@@ -820,9 +820,9 @@ Module InventoryBalanceModule
 
                 RR = gcnnMain.RunSql(SQL.ToString, 0)
                 If RR < 0 Then
-                    If RR = SqlConnectorDefs.Com01Err.PrKeyErr Then
+                    If RR = Com01Def.Com01Err.PrKeyErr Then
                         PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
-                    ElseIf RR = SqlConnectorDefs.Com01Err.LockErr Then
+                    ElseIf RR = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                     Else
                         PO_ErrMsg = "在庫登録データの追加に失敗しました。"

@@ -22,7 +22,7 @@ Module MDL_Main
     Private m_mutex As System.Threading.Mutex
 
     '削除処理中画面
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Public m_sTextFolderPath As String = ""
 

@@ -96,7 +96,7 @@ Partial Public Class AccountDetailForm
                 Next
             End With
 
-            If AppFramework.gunySIWAKE_BMN = AccountDefinitions.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 Me.lblBmnSiyo.Text = "有り"
             Else
                 Me.lblBmnSiyo.Text = "無し"
@@ -130,13 +130,13 @@ Partial Public Class AccountDetailForm
 
                 With .KmkLst(g_nKmkLstIdx)
                     Select Case .C06_GENKAKE_FL
-                        Case AccountDefinitions.genmGenKakeFl.Kake     '掛取引
+                        Case FKDef.genmGenKakeFl.Kake     '掛取引
                             lblGenkakeFl.Text = "掛"
 
-                        Case AccountDefinitions.genmGenKakeFl.Cash     '現金取引
+                        Case FKDef.genmGenKakeFl.Cash     '現金取引
                             lblGenkakeFl.Text = "現金"
 
-                        Case AccountDefinitions.genmGenKakeFl.Mae  '前受/前払
+                        Case FKDef.genmGenKakeFl.Mae  '前受/前払
                             If .C06_MUKE_FUGO <> 0 Then
                                 '前受金マイナス（→貸記）なら"前受"表示
                                 lblGenkakeFl.Text = "前受"
@@ -217,7 +217,7 @@ Partial Public Class AccountDetailForm
             End With
 
             '//部門使用フラグが「無し」の時は部門フラグは無条件にオフとする
-            If (AppFramework.gunySIWAKE_BMN <> AccountDefinitions.genmSiwakeBmn.Ari) Then
+            If (FK01.gunySIWAKE_BMN <> FKDef.genmSiwakeBmn.Ari) Then
                 With chkKariBmnFl
                     .Checked = False
                     .Enabled = False
@@ -304,7 +304,7 @@ Partial Public Class AccountDetailForm
         Dim WinStsBuf As String = ""
         Try
             '-- ウィンドウサイズを復元 --
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "WindowState", WinStsBuf) = 0 _
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", WinStsBuf) = 0 _
                     AndAlso IsNumeric(WinStsBuf) Then
                 ' CStr of the saved state writes its numeric value, for example "2" for Maximized.
                 ' A minimized state is ignored and no bounds are applied, so the form opens at its
@@ -318,13 +318,13 @@ Partial Public Class AccountDetailForm
                         Me.WindowState = FormWindowState.Maximized
                     Case Else
                         '-- ウィンドウサイズを復元 --
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenLeft", WinStsBuf) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", WinStsBuf) = 0 _
                                 AndAlso IsNumeric(WinStsBuf) Then Me.Left = CInt(WinStsBuf)
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenTop", WinStsBuf) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", WinStsBuf) = 0 _
                                 AndAlso IsNumeric(WinStsBuf) Then Me.Top = CInt(WinStsBuf)
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenWidth", WinStsBuf) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", WinStsBuf) = 0 _
                                 AndAlso IsNumeric(WinStsBuf) Then Me.Width = CInt(WinStsBuf)
-                        If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenHeight", WinStsBuf) = 0 _
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", WinStsBuf) = 0 _
                                 AndAlso IsNumeric(WinStsBuf) Then Me.Height = CInt(WinStsBuf)
                 End Select
             End If
@@ -389,11 +389,11 @@ Partial Public Class AccountDetailForm
     Private Sub AccountDetailForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             '-- ウィンドウサイズを保存 --
-            Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-            Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
         Catch ex As Exception
         End Try

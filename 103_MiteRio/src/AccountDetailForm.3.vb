@@ -262,19 +262,19 @@ Partial Public Class AccountDetailForm
                 ' Index 0 is the item that Back or Delete selects in
                 ' cboUnEditableFirstBlank_KeyDown.
                 .Items.Clear()
-                .AddList("0:なし", AccountDefinitions.genmBubyoIToriskKbn.None)
-                .AddList("1:得意先", AccountDefinitions.genmBubyoIToriskKbn.Toksk)
-                .AddList("2:仕入先", AccountDefinitions.genmBubyoIToriskKbn.Sirsk)
-                .AddList("3:受注の得意先", AccountDefinitions.genmBubyoIToriskKbn.JyuToksk)
+                .AddList("0:なし", FKDef.genmBubyoIToriskKbn.None)
+                .AddList("1:得意先", FKDef.genmBubyoIToriskKbn.Toksk)
+                .AddList("2:仕入先", FKDef.genmBubyoIToriskKbn.Sirsk)
+                .AddList("3:受注の得意先", FKDef.genmBubyoIToriskKbn.JyuToksk)
             End With
 
             '貸方取引先区分
             With cboKasiToriskKbn
                 .Items.Clear()
-                .AddList("0:なし", AccountDefinitions.genmBubyoIToriskKbn.None)
-                .AddList("1:得意先", AccountDefinitions.genmBubyoIToriskKbn.Toksk)
-                .AddList("2:仕入先", AccountDefinitions.genmBubyoIToriskKbn.Sirsk)
-                .AddList("3:受注の得意先", AccountDefinitions.genmBubyoIToriskKbn.JyuToksk)
+                .AddList("0:なし", FKDef.genmBubyoIToriskKbn.None)
+                .AddList("1:得意先", FKDef.genmBubyoIToriskKbn.Toksk)
+                .AddList("2:仕入先", FKDef.genmBubyoIToriskKbn.Sirsk)
+                .AddList("3:受注の得意先", FKDef.genmBubyoIToriskKbn.JyuToksk)
             End With
 
             '付箋カラー

@@ -10,18 +10,18 @@ Friend Module BugyoTaxJudge
     '貸方補助有効
     Public KasiHjoFl As Boolean
     '借方科目債務債権有効
-    Public KariToriskKbnLst As List(Of AccountDefinitions.genmBubyoIToriskKbn)
+    Public KariToriskKbnLst As List(Of FKDef.genmBubyoIToriskKbn)
     '貸方科目債務債権有効
-    Public KasiToriskKbnLst As List(Of AccountDefinitions.genmBubyoIToriskKbn)
+    Public KasiToriskKbnLst As List(Of FKDef.genmBubyoIToriskKbn)
 
     ''' <summary>判定結果Struct初期化ルーチン</summary>
     ''' <remarks>Recordを初期化するルーチン</remarks>
     Public Sub Initialize()
       KariHjoFl = False
       KasiHjoFl = False
-      KariToriskKbnLst = New List(Of AccountDefinitions.genmBubyoIToriskKbn)
+      KariToriskKbnLst = New List(Of FKDef.genmBubyoIToriskKbn)
       KariToriskKbnLst.Clear()
-      KasiToriskKbnLst = New List(Of AccountDefinitions.genmBubyoIToriskKbn)
+      KasiToriskKbnLst = New List(Of FKDef.genmBubyoIToriskKbn)
       KasiToriskKbnLst.Clear()
     End Sub
   End Structure
@@ -66,11 +66,11 @@ Friend Module BugyoTaxJudge
               Case "511", "512",
                    "521", "522",
                    "531", "532"
-                typRetYukoJudge.KariToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None, AccountDefinitions.genmBubyoIToriskKbn.Toksk})
-                typRetYukoJudge.KasiToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.Toksk)
+                typRetYukoJudge.KariToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None, FKDef.genmBubyoIToriskKbn.Toksk})
+                typRetYukoJudge.KasiToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.Toksk)
               Case Else
-                typRetYukoJudge.KariToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.Toksk)
-                typRetYukoJudge.KasiToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None, AccountDefinitions.genmBubyoIToriskKbn.Toksk})
+                typRetYukoJudge.KariToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.Toksk)
+                typRetYukoJudge.KasiToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None, FKDef.genmBubyoIToriskKbn.Toksk})
             End Select
           Case DenBnrIdx.Purchase
             '伝票分類＝仕入
@@ -80,29 +80,29 @@ Friend Module BugyoTaxJudge
               Case "111", "112",
                    "121", "122",
                    "131", "132"
-                typRetYukoJudge.KariToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.Sirsk)
-                typRetYukoJudge.KasiToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None,
-                                                        AccountDefinitions.genmBubyoIToriskKbn.Sirsk, AccountDefinitions.genmBubyoIToriskKbn.JyuToksk})
+                typRetYukoJudge.KariToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.Sirsk)
+                typRetYukoJudge.KasiToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None,
+                                                        FKDef.genmBubyoIToriskKbn.Sirsk, FKDef.genmBubyoIToriskKbn.JyuToksk})
               Case Else
-                typRetYukoJudge.KariToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None,
-                                                        AccountDefinitions.genmBubyoIToriskKbn.Sirsk, AccountDefinitions.genmBubyoIToriskKbn.JyuToksk})
-                typRetYukoJudge.KasiToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.Sirsk)
+                typRetYukoJudge.KariToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None,
+                                                        FKDef.genmBubyoIToriskKbn.Sirsk, FKDef.genmBubyoIToriskKbn.JyuToksk})
+                typRetYukoJudge.KasiToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.Sirsk)
             End Select
           Case DenBnrIdx.Receipt
             '伝票分類＝入金
             Select Case PI_DenkuCd.Trim
               ' Only "618" also accepts Sirsk on the debit side.
               Case "618"
-                typRetYukoJudge.KariToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None,
-                                                        AccountDefinitions.genmBubyoIToriskKbn.Toksk, AccountDefinitions.genmBubyoIToriskKbn.Sirsk})
-                typRetYukoJudge.KasiToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None,
-                                                        AccountDefinitions.genmBubyoIToriskKbn.Toksk})
+                typRetYukoJudge.KariToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None,
+                                                        FKDef.genmBubyoIToriskKbn.Toksk, FKDef.genmBubyoIToriskKbn.Sirsk})
+                typRetYukoJudge.KasiToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None,
+                                                        FKDef.genmBubyoIToriskKbn.Toksk})
               Case Else
                 '上記以外
-                typRetYukoJudge.KariToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None,
-                                                        AccountDefinitions.genmBubyoIToriskKbn.Toksk})
-                typRetYukoJudge.KasiToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None,
-                                                        AccountDefinitions.genmBubyoIToriskKbn.Toksk})
+                typRetYukoJudge.KariToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None,
+                                                        FKDef.genmBubyoIToriskKbn.Toksk})
+                typRetYukoJudge.KasiToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None,
+                                                        FKDef.genmBubyoIToriskKbn.Toksk})
             End Select
           Case DenBnrIdx.Payment
             '伝票分類＝支払
@@ -110,11 +110,11 @@ Friend Module BugyoTaxJudge
               Case Else
                 '全ての支払電区
                 typRetYukoJudge.KariToriskKbnLst.AddRange(
-                      {AccountDefinitions.genmBubyoIToriskKbn.None,
-                      AccountDefinitions.genmBubyoIToriskKbn.Sirsk})
+                      {FKDef.genmBubyoIToriskKbn.None,
+                      FKDef.genmBubyoIToriskKbn.Sirsk})
                 typRetYukoJudge.KasiToriskKbnLst.AddRange(
-                      {AccountDefinitions.genmBubyoIToriskKbn.None,
-                      AccountDefinitions.genmBubyoIToriskKbn.Sirsk})
+                      {FKDef.genmBubyoIToriskKbn.None,
+                      FKDef.genmBubyoIToriskKbn.Sirsk})
             End Select
           Case DenBnrIdx.Automatic
             '伝票分類＝自動
@@ -123,27 +123,27 @@ Friend Module BugyoTaxJudge
                    "971",
                    "981",
                    "992"
-                typRetYukoJudge.KariToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.Toksk)
-                typRetYukoJudge.KasiToriskKbnLst.AddRange({AccountDefinitions.genmBubyoIToriskKbn.None,
-                                                        AccountDefinitions.genmBubyoIToriskKbn.Toksk})
+                typRetYukoJudge.KariToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.Toksk)
+                typRetYukoJudge.KasiToriskKbnLst.AddRange({FKDef.genmBubyoIToriskKbn.None,
+                                                        FKDef.genmBubyoIToriskKbn.Toksk})
               Case "965", "975",
                    "985"
                 typRetYukoJudge.KariToriskKbnLst.AddRange(
-                                              {AccountDefinitions.genmBubyoIToriskKbn.None,
-                                              AccountDefinitions.genmBubyoIToriskKbn.Sirsk, AccountDefinitions.genmBubyoIToriskKbn.JyuToksk})
-                typRetYukoJudge.KasiToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.Sirsk)
+                                              {FKDef.genmBubyoIToriskKbn.None,
+                                              FKDef.genmBubyoIToriskKbn.Sirsk, FKDef.genmBubyoIToriskKbn.JyuToksk})
+                typRetYukoJudge.KasiToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.Sirsk)
               Case "995", "997",
                    "996"
                 typRetYukoJudge.KariToriskKbnLst.AddRange(
-                                              {AccountDefinitions.genmBubyoIToriskKbn.None,
-                                              AccountDefinitions.genmBubyoIToriskKbn.Sirsk})
-                typRetYukoJudge.KasiToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.Sirsk)
+                                              {FKDef.genmBubyoIToriskKbn.None,
+                                              FKDef.genmBubyoIToriskKbn.Sirsk})
+                typRetYukoJudge.KasiToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.Sirsk)
             End Select
         End Select
       Case Else
         '合計表示、1日集計表示
-        typRetYukoJudge.KariToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.None)
-        typRetYukoJudge.KasiToriskKbnLst.Add(AccountDefinitions.genmBubyoIToriskKbn.None)
+        typRetYukoJudge.KariToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.None)
+        typRetYukoJudge.KasiToriskKbnLst.Add(FKDef.genmBubyoIToriskKbn.None)
     End Select
 
     Return typRetYukoJudge

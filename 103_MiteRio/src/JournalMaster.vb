@@ -33,7 +33,7 @@ Public Class JournalMaster
         Dim KARI_BUN_KMK1 As String
         Dim KARI_BUN_KMK2 As String
         Dim KARI_HJO_FL As Integer
-        Dim KARI_TORISK_KBN As AccountDefinitions.genmBubyoIToriskKbn
+        Dim KARI_TORISK_KBN As FKDef.genmBubyoIToriskKbn
         Dim KASI_BMN_FL As Integer
         Dim KASI_BMN As String
         Dim KASI_KMK As String
@@ -41,7 +41,7 @@ Public Class JournalMaster
         Dim KASI_BUN_KMK1 As String
         Dim KASI_BUN_KMK2 As String
         Dim KASI_HJO_FL As Integer
-        Dim KASI_TORISK_KBN As AccountDefinitions.genmBubyoIToriskKbn
+        Dim KASI_TORISK_KBN As FKDef.genmBubyoIToriskKbn
         Dim Description As String
         Dim FUSEN_COLOR As Integer
         Dim FUSEN_MOJI As String
@@ -67,12 +67,12 @@ Public Class JournalMaster
 
         Dim C06_DENKU_CD As String
         Dim C06_DENKU_RM As String
-        Dim C06_GENKAKE_FL As AccountDefinitions.genmGenKakeFl
+        Dim C06_GENKAKE_FL As FKDef.genmGenKakeFl
         Dim C06_URIK_FUGO As Integer
         Dim C06_KAIK_FUGO As Integer
         Dim C06_MUKE_FUGO As Integer
         Dim C06_MHAR_FUGO As Integer
-        Dim C06_UTIWAKE_FL As AccountDefinitions.genmUtiwakeFl
+        Dim C06_UTIWAKE_FL As FKDef.genmUtiwakeFl
         ''' <summary>
         ''' Resets every field. CNTER becomes -1, which makes Lock_C83_BUGYO skip the counter
         ''' comparison.
@@ -88,7 +88,7 @@ Public Class JournalMaster
             KARI_BUN_KMK1 = ""
             KARI_BUN_KMK2 = ""
             KARI_HJO_FL = 0
-            KARI_TORISK_KBN = AccountDefinitions.genmBubyoIToriskKbn.None
+            KARI_TORISK_KBN = FKDef.genmBubyoIToriskKbn.None
             KASI_BMN_FL = 0
             KASI_BMN = ""
             KASI_KMK = ""
@@ -96,7 +96,7 @@ Public Class JournalMaster
             KASI_BUN_KMK1 = ""
             KASI_BUN_KMK2 = ""
             KASI_HJO_FL = 0
-            KASI_TORISK_KBN = AccountDefinitions.genmBubyoIToriskKbn.None
+            KASI_TORISK_KBN = FKDef.genmBubyoIToriskKbn.None
             Description = ""
             FUSEN_COLOR = 0
             FUSEN_MOJI = ""
@@ -113,12 +113,12 @@ Public Class JournalMaster
 
             C06_DENKU_CD = ""
             C06_DENKU_RM = ""
-            C06_GENKAKE_FL = AccountDefinitions.genmGenKakeFl.None
+            C06_GENKAKE_FL = FKDef.genmGenKakeFl.None
             C06_URIK_FUGO = 0
             C06_KAIK_FUGO = 0
             C06_MUKE_FUGO = 0
             C06_MHAR_FUGO = 0
-            C06_UTIWAKE_FL = AccountDefinitions.genmUtiwakeFl.Nasi
+            C06_UTIWAKE_FL = FKDef.genmUtiwakeFl.Nasi
         End Sub
     End Structure
 
@@ -279,7 +279,7 @@ Public Class JournalMaster
             strSql = strSql & " DK.DEN_BNR_CD IN ('" & EscapeSql(PI_DenBnrCd) & "', '" & EscapeSql(PI_DenBnrCd2) & "') AND "
         End If
         ' The company comes from AppFramework.gstrKaiCd, not from the caller.
-        strSql = strSql & " DK.KAISYA_CD = '" & EscapeSql(AppFramework.gstrKaiCd) & "' "
+        strSql = strSql & " DK.KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' "
 
         strSql = strSql & "ORDER BY "
         ' Rows come back in DENKU_CD order, so the list follows slip category code order.
@@ -325,7 +325,7 @@ Public Class JournalMaster
             PO_Struct.KARI_BUN_KMK1 = CStr(PI_dr("KARI_BUN_KMK1")).Trim
             PO_Struct.KARI_BUN_KMK2 = CStr(PI_dr("KARI_BUN_KMK2")).Trim
             PO_Struct.KARI_HJO_FL = CInt(PI_dr("KARI_HJO_FL"))
-            PO_Struct.KARI_TORISK_KBN = CType(PI_dr("KARI_TORISK_KBN"), AccountDefinitions.genmBubyoIToriskKbn)
+            PO_Struct.KARI_TORISK_KBN = CType(PI_dr("KARI_TORISK_KBN"), FKDef.genmBubyoIToriskKbn)
             PO_Struct.KASI_BMN_FL = CInt(PI_dr("KASI_BMN_FL"))
             PO_Struct.KASI_BMN = CStr(PI_dr("KASI_BMN")).Trim
             PO_Struct.KASI_KMK = CStr(PI_dr("KASI_KMK")).Trim
@@ -333,7 +333,7 @@ Public Class JournalMaster
             PO_Struct.KASI_BUN_KMK1 = CStr(PI_dr("KASI_BUN_KMK1")).Trim
             PO_Struct.KASI_BUN_KMK2 = CStr(PI_dr("KASI_BUN_KMK2")).Trim
             PO_Struct.KASI_HJO_FL = CInt(PI_dr("KASI_HJO_FL"))
-            PO_Struct.KASI_TORISK_KBN = CType(PI_dr("KASI_TORISK_KBN"), AccountDefinitions.genmBubyoIToriskKbn)
+            PO_Struct.KASI_TORISK_KBN = CType(PI_dr("KASI_TORISK_KBN"), FKDef.genmBubyoIToriskKbn)
             PO_Struct.Description = CStr(PI_dr("TEKIYOU")).Trim
             PO_Struct.FUSEN_COLOR = CInt(PI_dr("FUSEN_COLOR"))
             PO_Struct.FUSEN_MOJI = CStr(PI_dr("FUSEN_MOJI")).Trim
@@ -351,12 +351,12 @@ Public Class JournalMaster
         ' Filled for every row, matched or not.
         PO_Struct.C06_DENKU_CD = CStr(PI_dr("C06_DENKU_CD")).Trim
         PO_Struct.C06_DENKU_RM = CStr(PI_dr("C06_DENKU_RM")).Trim
-        PO_Struct.C06_GENKAKE_FL = CType(PI_dr("C06_GENKAKE_FL"), AccountDefinitions.genmGenKakeFl)
+        PO_Struct.C06_GENKAKE_FL = CType(PI_dr("C06_GENKAKE_FL"), FKDef.genmGenKakeFl)
         PO_Struct.C06_URIK_FUGO = CInt(PI_dr("C06_URIK_FUGO"))
         PO_Struct.C06_KAIK_FUGO = CInt(PI_dr("C06_KAIK_FUGO"))
         PO_Struct.C06_MUKE_FUGO = CInt(PI_dr("C06_MUKE_FUGO"))
         PO_Struct.C06_MHAR_FUGO = CInt(PI_dr("C06_MHAR_FUGO"))
-        PO_Struct.C06_UTIWAKE_FL = CType(PI_dr("C06_UTIWAKE_FL"), AccountDefinitions.genmUtiwakeFl)
+        PO_Struct.C06_UTIWAKE_FL = CType(PI_dr("C06_UTIWAKE_FL"), FKDef.genmUtiwakeFl)
     End Sub
 
 

@@ -128,14 +128,14 @@ Friend Module MDL_Main
         System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
         '' データモジュールのPG-ID設定
-        AppFramework.gstrPgID = C_PG_ID
-        If AppFramework.FK01_Initialize(True, strExpMsg) <> 0 Then
+        FK01.gstrPgID = C_PG_ID
+        If FK01.FK01_Initialize(True, strExpMsg) <> 0 Then
           ' Exit Sub still runs Finally, so the mutex is released and any message in strExpMsg is
           ' shown.
           Exit Sub
         End If
 
-        AppFramework.FK01_WriteOpeLog("起動", "")
+        FK01.FK01_WriteOpeLog("起動", "")
         ''//============================================================
         ''// メインフォーム起動
         ''//============================================================
@@ -151,7 +151,7 @@ Friend Module MDL_Main
         End If
 
         ' Application.Run blocks until the form closes, so this runs only after the session ends.
-        AppFramework.FK01_Finalize()
+        FK01.FK01_Finalize()
       End If
 
     Catch ex As Exception

@@ -542,7 +542,7 @@ Partial Public Class FRM_D01_001
 
             ds = New DataSet
             intSts = FK01.gcnnMain.ExecuteAdapter(strSQL, ds, "")
-            If intSts <> Com01Def.Com01Err.Nml Then
+            If intSts <> Com01Def.Com01Err.Ok Then
                 ' Status Inv is reported as 15 (not running yet). Any other non-Nml status is an
                 ' error.
                 If intSts = Com01Def.Com01Err.Inv Then

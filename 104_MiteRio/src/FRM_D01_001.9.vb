@@ -215,7 +215,7 @@ Partial Public Class FRM_D01_001
             iRtn = gcnnMain.ExecuteAdapter(SQL, ds_Dummy, "")
             ' Inv is the result when the query finds no rows. Any other non-normal result is a
             ' read failure and aborts without the company-wide fallback.
-            If iRtn <> Com01Def.Com01Err.Nor Then
+            If iRtn <> Com01Def.Com01Err.Ok Then
                 If iRtn = Com01Def.Com01Err.Inv Then
 
                     ' This runs only when the user has no rows of their own. If the user has even
@@ -237,7 +237,7 @@ Partial Public Class FRM_D01_001
                     ds_Dummy = New DataSet
 
                     iRtn = gcnnMain.ExecuteAdapter(SQL, ds_Dummy, "")
-                    If iRtn <> Com01Def.Com01Err.Nor Then
+                    If iRtn <> Com01Def.Com01Err.Ok Then
                         If iRtn = Com01Def.Com01Err.Inv Then
                             '共通項目スキップの設定がテーブルに格納されていない
                             SkipSetting_By_C11_KOUMOKU = FKCom.C_ERR_OK

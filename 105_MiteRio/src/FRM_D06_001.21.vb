@@ -358,7 +358,7 @@ Partial Public Class FRM_D06_001
 
             liErr = FK01.gcnnMain.ExecuteAdapter(strSQL, dsread, "")
             Select Case liErr
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.Inv
                     Return 15
                 Case Else
@@ -528,7 +528,7 @@ Partial Public Class FRM_D06_001
             dsread = New DataSet()
             liErr = FK01.gcnnMain.ExecuteAdapter(strSQL, dsread, "")
             Select Case liErr
-                Case Com01Def.Com01Err.Suc
+                Case Com01Def.Com01Err.Ok
                 Case Com01Def.Com01Err.Inv
                     Return 15
                 Case Else

@@ -11,7 +11,7 @@ Partial Class FRM_D06_001
     '画面名
 
     '品マス起動用
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
+    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 
     'スプレッドコントロール情報
 

@@ -116,7 +116,7 @@ Partial Public Class FRM_D11_001
 
             ds = New DataSet
             intRtn = gcnnMain.ExecuteAdapter(strSQL, ds, "")
-            If intRtn <> Com01Def.Com01Err.Suc Then
+            If intRtn <> Com01Def.Com01Err.Ok Then
                 If intRtn = Com01Def.Com01Err.Inv Then
                     '担当者で絞り込んで読込できなかった場合、次に全体から読み込み
                     strSQL = ""
@@ -132,7 +132,7 @@ Partial Public Class FRM_D11_001
 
                     ds = New DataSet
                     intRtn = gcnnMain.ExecuteAdapter(strSQL, ds, "")
-                    If intRtn <> Com01Def.Com01Err.Suc Then
+                    If intRtn <> Com01Def.Com01Err.Ok Then
                         If intRtn = Com01Def.Com01Err.Inv Then
                             Return 0
                         Else

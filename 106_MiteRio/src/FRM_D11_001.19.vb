@@ -285,7 +285,7 @@ Partial Public Class FRM_D11_001
 
                         '入数が０の場合の対応
                         If OL.IRI_SUR <> 0 Then
-                            OL.CASE_SUR = COM07_RoundDecimal(OL.SUR / OL.IRI_SUR, 0, COM07.Com07_RoundKbn.Up, False)
+                            OL.CASE_SUR = COM07_RoundDecimal(OL.SUR / OL.IRI_SUR, 0, Com07.Com07_RoundKbn.Up, False)
                         End If
                         ' The order's cost amount is reused only when nothing has shipped yet,
                         ' URI_USE_JYUGENKA is Ari, and the method is not warehouse moving average.
@@ -320,13 +320,13 @@ Partial Public Class FRM_D11_001
 
                                 ' The foreign amount is rounded to the currency's amount digits
                                 ' using the slip's rounding flag.
-                                OL.GAI_KIN = COM07_RoundDecimal(OL.GAI_KIN, Me.m_Target.GAI_KIN_KETA, CType(PO_UriData.KNG_HSU_FL, COM07.Com07_RoundKbn), True)
+                                OL.GAI_KIN = COM07_RoundDecimal(OL.GAI_KIN, Me.m_Target.GAI_KIN_KETA, CType(PO_UriData.KNG_HSU_FL, Com07.Com07_RoundKbn), True)
                             End If
                             ' Yen values are the foreign value times RATE. For example, 2.50 at a
                             ' rate of 150 gives a price of 375. The amount is rounded to whole
                             ' yen.
-                            OL.TANKA = COM07_RoundDecimal(OL.GAI_TANKA * PO_UriData.RATE, FK01.gKetaTANKA_SYOSU_DISP, CType(Me.m_Toksk.KNG_HSU_FL, COM07.Com07_RoundKbn), False)
-                            OL.KIN = COM07_RoundDecimal(OL.GAI_KIN * PO_UriData.RATE, 0, CType(Me.m_Toksk.KNG_HSU_FL, COM07.Com07_RoundKbn), False)
+                            OL.TANKA = COM07_RoundDecimal(OL.GAI_TANKA * PO_UriData.RATE, FK01.gKetaTANKA_SYOSU_DISP, CType(Me.m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
+                            OL.KIN = COM07_RoundDecimal(OL.GAI_KIN * PO_UriData.RATE, 0, CType(Me.m_Toksk.KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                         End If
 
                         OL.IKKATUZEI = 0

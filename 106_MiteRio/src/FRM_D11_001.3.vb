@@ -178,7 +178,7 @@ Partial Public Class FRM_D11_001
             If nRet <> 0 Then Exit Try
 
             '画面サイズをIniから取得
-            nRet = COM05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", strBuf)
+            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", strBuf)
             If nRet = 0 Then
                 ' Widths are stored by column position and are written with a trailing comma. For
                 ' example, three columns give "80,120,60,", which splits into four items. The
@@ -322,7 +322,7 @@ Partial Public Class FRM_D11_001
             End With
 
             'GamenWidth
-            nRet = COM05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf)
+            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf)
             If nRet = 0 Then
                 If IsNumeric(strBuf) Then
                     Select Case CInt(strBuf)
@@ -336,25 +336,25 @@ Partial Public Class FRM_D11_001
                             '通常の時は位置を復元
 
                             '--- 画面の左位置取得
-                            nRet = COM05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf)
+                            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf)
                             '--- 前回保存の値が取得できた時
                             If nRet = 0 AndAlso IsNumeric(strBuf) Then
                                 Me.Left = CInt(strBuf)
                             End If
                             '--- 画面位置：上 取得
-                            nRet = COM05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf)
+                            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf)
                             '--- 前回保存の値が取得できた時
                             If nRet = 0 AndAlso IsNumeric(strBuf) Then
                                 Me.Top = CInt(strBuf)
                             End If
                             '--- 画面の幅 取得
-                            nRet = COM05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf)
+                            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf)
                             '--- 前回保存の値が取得できた時
                             If nRet = 0 AndAlso IsNumeric(strBuf) Then
                                 Me.Width = CInt(strBuf)
                             End If
                             '--- 前回終了時の画面の高さ 取得
-                            nRet = COM05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf)
+                            nRet = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf)
                             '--- 前回保存の値が取得できた時
                             If nRet = 0 AndAlso IsNumeric(strBuf) Then
                                 Me.Height = CInt(strBuf)
@@ -477,11 +477,11 @@ Partial Public Class FRM_D11_001
 
             ' The bounds below are saved in every window state, even though loading uses them only
             ' for a normal window.
-            Call COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-            Call COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
-            Call COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-            Call COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-            Call COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
 
             If m_saveSpdWidth Then
                 'リスト列幅保存
@@ -491,7 +491,7 @@ Partial Public Class FRM_D11_001
                 For lngIdx As Integer = 0 To spd1.ActiveSheet.ColumnCount - 1
                     tmpWidth += spd1.ActiveSheet.Columns(lngIdx).Width & ","
                 Next
-                Call COM05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", tmpWidth)
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", tmpWidth)
             End If
 
             ' The handle is non-zero only when the form was opened through quick edit.

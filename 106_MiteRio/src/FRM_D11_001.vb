@@ -78,17 +78,17 @@ Partial Public Class FRM_D11_001
     ''' The program ID and executable name for the same launch target are kept side by side. Change
     ''' them together so the permission check and the started program refer to the same thing.
     ''' </summary>
-    Private Const C_TOKMST_EXENAME As String = "SeldaFen_M32.exe"
+    Private Const C_TOKMST_EXENAME As String = "FkHb_M32.exe"
     '品名マスタ起動用
     Private Const C_HINMST_PGID As String = "M52"
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
+    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 
     '納品明細照会起動用
     Private Const C_NHNLST_PGID As String = "DL11"
-    Private Const C_NHNLST_EXENAME As String = "SeldaFen_DL11.exe"
+    Private Const C_NHNLST_EXENAME As String = "FkHb_DL11.exe"
     ' 概略 売上一覧起動用
     Private Const C_GAILST_URI_PGID As String = "DL43"
-    Private Const C_GAILST_URI_EXENAME As String = "SeldaFen_DL43.exe"
+    Private Const C_GAILST_URI_EXENAME As String = "FkHb_DL43.exe"
 
     '受注データ起動用
     Private Const C_JYUDSP_PGID As String = "D06S"

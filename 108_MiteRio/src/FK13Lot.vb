@@ -102,7 +102,7 @@ Module FK13Lot
 
             ds = New DataSet
             cErr = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
-            If cErr <> Com01Def.Com01Err.Suc Then
+            If cErr <> Com01Def.Com01Err.Ok Then
                 ' Inv returns 15 with PO_ErrMsg left empty; any other failure keeps -255 and sets
                 ' the message.
                 If cErr = Com01Def.Com01Err.Inv Then
@@ -356,7 +356,7 @@ Module FK13Lot
 
             ds = New DataSet
             cErr = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
-            If cErr <> Com01Def.Com01Err.Suc Then
+            If cErr <> Com01Def.Com01Err.Ok Then
                 If cErr = Com01Def.Com01Err.Inv Then
                     GetAllLotZaiko_JYU = 15
                     Exit Function
@@ -488,7 +488,7 @@ Module FK13Lot
 
             ds = New DataSet
             cErr = FK01.gcnnMain.ExecuteAdapter(strSQL.ToString(), ds, "")
-            If cErr <> Com01Def.Com01Err.Suc Then
+            If cErr <> Com01Def.Com01Err.Ok Then
                 If cErr = Com01Def.Com01Err.Inv Then
                     GetAllLotZaiko_JyuZan = 15
                     Exit Function

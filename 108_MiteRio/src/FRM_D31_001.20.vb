@@ -476,7 +476,7 @@ Partial Public Class FRM_D31_001
                     If g_CopySetting.Old_TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti _
                        AndAlso m_Target.TAX_PROC_FL <> FKDef.genmTaxProcFl.DenUti Then
                         '外税→後付（内税はそのまま）
-                        COM07_CalcZeiOff(typBd.TANKA, typBd.ZEIRIT, COM07.Com07_Zeikbn.Uti, m_Sirsk.TAX_HSU_FL, decZeiOff, decZei)
+                        COM07_CalcZeiOff(typBd.TANKA, typBd.ZEIRIT, Com07.Com07_Zeikbn.Uti, m_Sirsk.TAX_HSU_FL, decZeiOff, decZei)
 
                         '税込み単価であることに注意
                         typBd.TANKA = decZeiOff
@@ -484,7 +484,7 @@ Partial Public Class FRM_D31_001
                        AndAlso m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenUti Then
 
                         '内税→後付（外税はそのまま）
-                        COM07_CalcZeiOff(typBd.TANKA, typBd.ZEIRIT, COM07.Com07_Zeikbn.Soto, m_Sirsk.TAX_HSU_FL, decZeiOff, decZei)
+                        COM07_CalcZeiOff(typBd.TANKA, typBd.ZEIRIT, Com07.Com07_Zeikbn.Soto, m_Sirsk.TAX_HSU_FL, decZeiOff, decZei)
 
                         '税込み単価であることに注意
                         typBd.TANKA = decZeiOff + decZei

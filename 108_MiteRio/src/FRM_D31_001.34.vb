@@ -53,7 +53,7 @@ Partial Public Class FRM_D31_001
             ' Quantity is the per-case count times the case count, rounded to gKetaSUR_SYOSU_CALC
             ' places with UpDown. Example: 12 × 2.5 = 30. A result outside ±9,999,999 counts as
             ' overflow.
-            wkSur = CDec(COM07_RoundDecimal(PI_IriSur * PI_CaseSur, gKetaSUR_SYOSU_CALC, COM07.Com07_RoundKbn.UpDown, False))
+            wkSur = CDec(COM07_RoundDecimal(PI_IriSur * PI_CaseSur, gKetaSUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
 
             If wkSur < -9999999 OrElse _
                wkSur > 9999999 Then
@@ -113,17 +113,17 @@ Partial Public Class FRM_D31_001
         '--------------------------------------------------------------------
 
         Try
-            wkKin = CDec(COM07_RoundDecimal(PI_Sur * PI_Tanka, 0I, CType(PI_KngHsuFl, COM07.Com07_RoundKbn), True)) '端数処理の設定にしたがう
+            wkKin = CDec(COM07_RoundDecimal(PI_Sur * PI_Tanka, 0I, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True)) '端数処理の設定にしたがう
 
             ' Here P means by quantity and anything else means by weight. AutoCalc_GaiKin uses the
             ' opposite sense, with K meaning weight. The CType to Com07_RoundKbn is a numeric
             ' cast, so genmKngHsuFl must keep values that match Com07_RoundKbn one to one.
             If PI_GenkaFL = "P" Then
                 '数量
-                wkKin = CDec(COM07_RoundDecimal(PI_Sur * PI_Tanka, 0I, CType(PI_KngHsuFl, COM07.Com07_RoundKbn), True)) '端数処理の設定にしたがう
+                wkKin = CDec(COM07_RoundDecimal(PI_Sur * PI_Tanka, 0I, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True)) '端数処理の設定にしたがう
             Else
                 '重量
-                wkKin = CDec(COM07_RoundDecimal(PI_Jur * PI_Tanka, 0I, CType(PI_KngHsuFl, COM07.Com07_RoundKbn), True)) '端数処理の設定にしたがう
+                wkKin = CDec(COM07_RoundDecimal(PI_Jur * PI_Tanka, 0I, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True)) '端数処理の設定にしたがう
             End If
 
             ' Amounts allow ±99,999,999,999, eleven integer digits. Quantity and weight allow only
@@ -186,9 +186,9 @@ Partial Public Class FRM_D31_001
                 ' The yen amount rounds to 0 places, but the foreign amount keeps PI_DecimalPlace
                 ' places. Example with 2 places and half-up rounding: 1.5 × 3.333 = 4.9995, which
                 ' becomes 5.00.
-                wkGaiKin = CDec(COM07_RoundDecimal(PI_Jur * PI_GaiTanka, PI_DecimalPlace, CType(PI_KngHsuFl, COM07.Com07_RoundKbn), True))
+                wkGaiKin = CDec(COM07_RoundDecimal(PI_Jur * PI_GaiTanka, PI_DecimalPlace, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True))
             Else
-                wkGaiKin = CDec(COM07_RoundDecimal(PI_Sur * PI_GaiTanka, PI_DecimalPlace, CType(PI_KngHsuFl, COM07.Com07_RoundKbn), True))
+                wkGaiKin = CDec(COM07_RoundDecimal(PI_Sur * PI_GaiTanka, PI_DecimalPlace, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), True))
             End If
 
             ' オーバーフローを検出
@@ -251,10 +251,10 @@ Partial Public Class FRM_D31_001
                 Case genmTaxProcFl.DenUti '内税
                     ' PI_Zeirit is an integer widened to Decimal. PI_TaxHsuFl is cast numerically
                     ' to Com07_RoundKbn, so both enums must keep matching values.
-                    COM07_CalcZeiOff(PI_Kin, CDec(PI_Zeirit), Com07_Zeikbn.Uti, CType(PI_TaxHsuFl, COM07.Com07_RoundKbn), wkZeioff, wkZei)
+                    COM07_CalcZeiOff(PI_Kin, CDec(PI_Zeirit), Com07_Zeikbn.Uti, CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), wkZeioff, wkZei)
 
                 Case genmTaxProcFl.DenSoto, genmTaxProcFl.DenMeisaiSoto, genmTaxProcFl.SeiqSoto '外税
-                    COM07_CalcZeiOff(PI_Kin, CDec(PI_Zeirit), Com07_Zeikbn.Soto, CType(PI_TaxHsuFl, COM07.Com07_RoundKbn), wkZeioff, wkZei)
+                    COM07_CalcZeiOff(PI_Kin, CDec(PI_Zeirit), Com07_Zeikbn.Soto, CType(PI_TaxHsuFl, Com07.Com07_RoundKbn), wkZeioff, wkZei)
 
                 Case Else
                     '税計算なし
@@ -322,7 +322,7 @@ Partial Public Class FRM_D31_001
 
             ' Weight is quantity times unit weight, rounded to gKetaJUR_SYOSU_CALC places.
             ' Example: 4 × 2.25 = 9.
-            wkJur = CDec(COM07_RoundDecimal(PI_Sur * PI_TaniJur, gKetaJUR_SYOSU_CALC, COM07.Com07_RoundKbn.UpDown, False))
+            wkJur = CDec(COM07_RoundDecimal(PI_Sur * PI_TaniJur, gKetaJUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
 
             If wkJur < -9999999 OrElse _
                wkJur > 9999999 Then

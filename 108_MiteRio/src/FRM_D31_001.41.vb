@@ -161,7 +161,7 @@ Partial Public Class FRM_D31_001
             DS1 = New DataSet
 
             r = gcnnMain.ExecuteAdapter(strSQL, DS1, "")
-            If r <> Com01Def.Com01Err.Nml Then
+            If r <> Com01Def.Com01Err.Ok Then
 
                 If r = Com01Def.Com01Err.Inv Then
                     ' An Inv result from ExecuteAdapter is returned as 15, which the polling loop

@@ -86,7 +86,7 @@ Partial Public Class FRM_FK03_JYU_MEI
     ''' The executable name embeds the same ID as C_JYUDSP_PGID, so the two constants must change
     ''' together.
     ''' </summary>
-    Private Const C_JYUDSP_EXENAME As String = "SeldaFen_D06S.exe"
+    Private Const C_JYUDSP_EXENAME As String = "FkHb_D06S.exe"
 
     ' スタイル名称
     Private Const C_STYLENAME_CHK As String = "styChk"

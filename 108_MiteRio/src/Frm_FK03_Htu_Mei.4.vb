@@ -308,7 +308,7 @@ Partial Public Class FRM_FK03_HTU_MEI
             nRet = FK01.gcnnMain.ExecuteAdapter(sSql, ds, "")
 
             ' 読み込み失敗
-            If nRet <> Com01Def.Com01Err.Suc Then
+            If nRet <> Com01Def.Com01Err.Ok Then
                 ' Inv becomes 15 without a message, which the callers treat as "not yet shown" or
                 ' "retry". Other failures return -255.
                 If nRet = Com01Def.Com01Err.Inv Then

@@ -589,7 +589,7 @@ Partial Public Class CLS_D11_Uri
             MySql.AppendLine(" D12_URI_BD.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "'  ")
             RstCOM01 = m_Com01.RunSql(MySql.ToString, 0)
             Select Case RstCOM01
-                Case Com01Def.Com01Err.NorMal
+                Case Com01Def.Com01Err.Ok
 
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、配賦先データの更新処理ができませんでした。" & Chr(13) & Chr(10)
@@ -671,7 +671,7 @@ Partial Public Class CLS_D11_Uri
             MySql.AppendLine(" KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "'  ")
             RstCOM01 = m_Com01.RunSql(MySql.ToString, 0)
             Select Case RstCOM01
-                Case Com01Def.Com01Err.NorMal
+                Case Com01Def.Com01Err.Ok
 
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & Chr(13) & Chr(10)

@@ -100,7 +100,7 @@ Partial Public Class CLS_D11_Uri
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(受注出荷履歴　データNo[" & PI_JDataNo & "]　受注明細SEQ[" & PI_JMeiSeq & "]　出荷No[" & PI_SyukkaNo & "])"
 
-            ElseIf intErr <> Com01Def.Com01Err.Success Then
+            ElseIf intErr <> Com01Def.Com01Err.Ok Then
                 '追加実行がエラーの場合
 
                 PO_ErrMsg = "受注出荷履歴の追加に失敗しました。" & vbCrLf
@@ -176,7 +176,7 @@ Partial Public Class CLS_D11_Uri
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(受注出荷履歴　売上データNo[" & PI_UriDataNo & "]　売上明細SEQ[" & PI_UriMeiSeq & "])"
 
-            ElseIf intErr <> Com01Def.Com01Err.Success Then
+            ElseIf intErr <> Com01Def.Com01Err.Ok Then
                 '更新実行がエラーの場合
 
                 PO_ErrMsg = "受注出荷履歴の更新に失敗しました。" & vbCrLf
@@ -256,7 +256,7 @@ Partial Public Class CLS_D11_Uri
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(受注出荷履歴　売上データNo[" & PI_UriDataNo & "]　売上明細SEQ[全て])"
                 End If
 
-            ElseIf intErr <> Com01Def.Com01Err.Success Then
+            ElseIf intErr <> Com01Def.Com01Err.Ok Then
                 '削除実行がエラーの場合
 
                 PO_ErrMsg = "受注出荷履歴の更新に失敗しました。"
@@ -495,7 +495,7 @@ Partial Public Class CLS_D11_Uri
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf
                 PO_ErrMsg = PO_ErrMsg & "(売上データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
 
-            ElseIf intErr <> Com01Def.Com01Err.Success Then
+            ElseIf intErr <> Com01Def.Com01Err.Ok Then
                 '追加実行がエラーの場合
 
                 PO_ErrMsg = "売上データヘッダの追加に失敗しました。" & vbCrLf

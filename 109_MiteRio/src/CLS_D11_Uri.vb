@@ -51,7 +51,7 @@ Partial Public Class CLS_D11_Uri
 
             w_DS = New DataSet
             wRet = m_Com01.ExecuteAdapter(wSql, w_DS, "")
-            If wRet <> Com01Def.Com01Err.Suc Then
+            If wRet <> Com01Def.Com01Err.Ok Then
                 If wRet = Com01Def.Com01Err.Inv Then
                     Return 15
                 Else
@@ -127,7 +127,7 @@ Partial Public Class CLS_D11_Uri
 
             w_DS = New DataSet
             wRet = m_Com01.ExecuteAdapter(wSql, w_DS, "")
-            If wRet <> Com01Def.Com01Err.Suc Then
+            If wRet <> Com01Def.Com01Err.Ok Then
                 If wRet = Com01Def.Com01Err.Inv Then
                     Return 15
                 Else

@@ -177,7 +177,7 @@ Partial Public Class CLS_D31_Sir
                               & "(仕入履歴データボディ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                     Exit Function
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     'OK
 
                 Case Else
@@ -253,7 +253,7 @@ Partial Public Class CLS_D31_Sir
                     End If
                     Exit Function
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     'OK
 
                 Case Else
@@ -434,7 +434,7 @@ Partial Public Class CLS_D31_Sir
                                 & "(仕入先仕入支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     Exit Function
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     'OK
 
                 Case Else
@@ -505,7 +505,7 @@ Partial Public Class CLS_D31_Sir
                             & "(仕入先仕入支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     Exit Function
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     'OK
 
                 Case Else
@@ -631,7 +631,7 @@ Partial Public Class CLS_D31_Sir
                                 & "(仕入先支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     Exit Function
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     'OK
 
                 Case Else
@@ -699,7 +699,7 @@ Partial Public Class CLS_D31_Sir
                             & "(仕入先支払累計　仕入データNo[" & CStr(PI_DataNo) & "])"
                     Exit Function
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     'OK
 
                 Case Else

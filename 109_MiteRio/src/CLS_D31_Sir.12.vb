@@ -138,7 +138,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(仕入先仕入支払前払累計　仕入データNo[" & PI_DataNo & "])"
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入先仕入支払前払累計の追加に失敗しました。" & vbCrLf & _
                                 "(仕入先仕入支払前払累計　仕入データNo[" & PI_DataNo & "])"
@@ -209,7 +209,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & _
                                 "(仕入先仕入支払前払累計　仕入データNo[" & PI_DataNo & "])"
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "仕入先仕入支払前払累計の更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & _
@@ -401,7 +401,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(倉庫商品累計　仕入データNo[" & PI_DataNo & "])"
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "倉庫商品累計の追加に失敗しました。" & vbCrLf & _
                                 "(倉庫商品累計　仕入データNo[" & PI_DataNo & "])"
@@ -453,7 +453,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & _
                                 "(倉庫商品累計　仕入データNo[" & PI_DataNo & "])"
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & _
@@ -572,7 +572,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & _
                                 "(Lot管理ﾃｰﾌﾞﾙ　仕入データNo[" & PI_DataNo & "])"
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "在庫管理テーブルの追加に失敗しました。" & vbCrLf & _
                                 "(Lot管理ﾃｰﾌﾞﾙ　仕入データNo[" & PI_DataNo & "])"
@@ -624,7 +624,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & _
                                 "(Lot管理ﾃｰﾌﾞﾙ　仕入データNo[" & PI_DataNo & "])"
                     Exit Try
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "Lot管理ﾃｰﾌﾞﾙの削除に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & _

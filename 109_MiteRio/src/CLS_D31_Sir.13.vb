@@ -92,7 +92,7 @@ Partial Public Class CLS_D31_Sir
                                             "仕入データNo[" & PI_Struct.DATA_NO & "]　" & _
                                             "支払締日[" & PI_Struct.SIME_YMD & "]　" & _
                                             "回収予定日[" & PI_Struct.KAISYU_YMD & "])"
-                Case Is <> Com01Def.Com01Err.Success
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "決済予定データの追加に失敗しました。" & Chr(13) & Chr(10) & _
                                 "(決済予定データ　支払先コード[" & PI_Struct.SIHSK_CD & "]　" & _
                                             "仕入データNo[" & PI_Struct.DATA_NO & "]　" & _
@@ -157,7 +157,7 @@ Partial Public Class CLS_D31_Sir
                                 "(決済予定データ　支払先コード[" & PI_SihskCd & "]　" & _
                                             "支払締日[" & PI_SimeYmd & "])"
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
                 Case Else
                     PO_ErrMsg = "決済予定データの更新に失敗しました。" & Chr(13) & Chr(10) & _
@@ -213,7 +213,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & Chr(13) & Chr(10) & _
                                 "(決済予定データ　仕入データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
                 Case Else
                     PO_ErrMsg = "決済予定データの更新に失敗しました。" & Chr(13) & Chr(10) & _
@@ -353,7 +353,7 @@ Partial Public Class CLS_D31_Sir
                                                          "配賦先明細SEQ[" & CInt(aHaiMeiSEQ(i)) & "])"
                             GoTo ExitTry
 
-                        Case Is <> Com01Def.Com01Err.Success
+                        Case Is <> Com01Def.Com01Err.Ok
                             PO_ErrMsg = "配賦データの追加に失敗しました。" & Chr(13) & Chr(10)
                             PO_ErrMsg = PO_ErrMsg & "(配賦データ　配賦元仕入ﾃﾞｰﾀNO[" & PI_HdStruct.DATA_NO & "]　" & _
                                                          "配賦先ﾃﾞｰﾀNO[" & PI_HdStruct.SIR_DATA_NO & "]　" & _
@@ -415,7 +415,7 @@ ExitTry:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、削除処理ができませんでした。" & Chr(13) & Chr(10)
                     PO_ErrMsg = PO_ErrMsg & "(配賦データ　配賦元仕入ﾃﾞｰﾀNO[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.Success
+                Case Com01Def.Com01Err.Ok
                     intRtn = 0
                 Case Else
                     PO_ErrMsg = "配賦データの削除に失敗しました。" & Chr(13) & Chr(10)
@@ -549,7 +549,7 @@ ExitTry:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、配賦先データの更新処理ができませんでした。（配賦金額クリア）" & Chr(13) & Chr(10)
                     PO_ErrMsg = PO_ErrMsg & "(仕入ボディ　仕入ﾃﾞｰﾀNO[" & PI_SirDataNo & "])"
 
-                Case Is <> Com01Def.Com01Err.Success
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "配賦先の仕入ボディ更新に失敗しました。（配賦金額クリア）" & Chr(13) & Chr(10)
                     PO_ErrMsg = PO_ErrMsg & "(仕入ボディ　仕入ﾃﾞｰﾀNO[" & PI_SirDataNo & "])"
 
@@ -650,7 +650,7 @@ ExitTry:
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、配賦先データの更新処理ができませんでした。" & Chr(13) & Chr(10)
                     PO_ErrMsg = PO_ErrMsg & "(仕入ボディ　配賦金額および配賦後単価更新　仕入ﾃﾞｰﾀNO[" & PI_SirDataNo & "])"
 
-                Case Is <> Com01Def.Com01Err.Success
+                Case Is <> Com01Def.Com01Err.Ok
                     PO_ErrMsg = "配賦先の仕入ボディ更新に失敗しました。" & Chr(13) & Chr(10)
                     PO_ErrMsg = PO_ErrMsg & "(仕入ボディ　配賦金額および配賦後単価更新　仕入ﾃﾞｰﾀNO[" & PI_SirDataNo & "])"
 

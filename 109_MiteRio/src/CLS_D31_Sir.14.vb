@@ -681,7 +681,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = PO_ErrMsg & "(仕入ヘッダ　配賦済みフラグおよびカウンタ更新　仕入ﾃﾞｰﾀNO[" & PI_SirDataNo & "])"
                     '失敗
                     GoTo ThisMethodEnd
-                Case Com01Def.Com01Err.Normal '正常終了
+                Case Com01Def.Com01Err.Ok '正常終了
                     '何もしない
                 Case Else
                     PO_ErrMsg = "仕入ヘッダィの更新に失敗しました。" & vbCrLf

@@ -71,7 +71,7 @@ Partial Public Class CLS_D31_Sir
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(発注入荷履歴　仕入データNo[" & CStr(PI_SirDataNo) & "]　仕入明細SEQ[" & CStr(PI_SirMeiSeq) & "])"
                     GoTo F_ENDS
 
-                Case Com01Def.Com01Err.NormalErr
+                Case Com01Def.Com01Err.Ok
                     If U_Cnt = 0 Then
                         PO_ErrMsg = "更新データがありませんでした。" & vbCrLf & "(発注入荷履歴　仕入データNo[" & CStr(PI_SirDataNo) & "]　仕入明細SEQ[" & CStr(PI_SirMeiSeq) & "])"
                         GoTo F_ENDS
@@ -139,7 +139,7 @@ F_ENDS:
                 End If
                 GoTo F_ENDS
 
-            ElseIf U_Err <> Com01Def.Com01Err.NormalErr Then
+            ElseIf U_Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "発注入荷履歴の更新に失敗しました。"
                 If PI_SirMeiSeq <> -1 Then
                     PO_ErrMsg = PO_ErrMsg & vbCrLf & "(発注入荷履歴　仕入データNo[" & CStr(PI_SirDataNo) & "]　仕入明細SEQ[" & CStr(PI_SirMeiSeq) & "])"
@@ -197,7 +197,7 @@ F_ENDS:
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(売上データヘッダ　データNo[" & CStr(PI_DataNo) & "])"
                 GoTo F_ENDS
 
-            ElseIf U_Err <> Com01Def.Com01Err.NormalErr Then
+            ElseIf U_Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "売上データヘッダの更新に失敗しました。" & vbCrLf & "(売上データヘッダ　データNo[" & CStr(PI_DataNo) & "])"
                 GoTo F_ENDS
 
@@ -269,7 +269,7 @@ F_ENDS:
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(売上データボディ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[" & CStr(PI_MeiSeq) & "])"
                 GoTo F_ENDS
 
-            ElseIf U_Err <> Com01Def.Com01Err.NormalErr Then
+            ElseIf U_Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "売上データボディの更新に失敗しました。" & vbCrLf & "(売上データボディ　データNo[" & CStr(PI_DataNo) & "]　明細SEQ[" & CStr(PI_MeiSeq) & "])"
                 GoTo F_ENDS
 
@@ -490,7 +490,7 @@ F_ENDS:
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf &
                             "(仕入データヘッダ　データNo[" & CStr(PI_HdStruct.DATA_NO) & "])"
                 GoTo F_ENDS
-            ElseIf U_Err <> Com01Def.Com01Err.NormalErr Then
+            ElseIf U_Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "仕入データヘッダの追加に失敗しました。" & vbCrLf &
                             "(仕入データヘッダ　データNo[" & CStr(PI_HdStruct.DATA_NO) & "])"
                 GoTo F_ENDS

@@ -145,7 +145,7 @@ Partial Public Class CLS_D31_Sir
                     ' The lock message names DATA_NO so the user can tell which header was busy.
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(仕入データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                 '2013/05/13
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     ' A normal run that matched no row is reported as "no data to update" and
                     ' returns -255, so a header deleted or never written is not taken as success.
                     If w_Ret = 0 Then
@@ -200,7 +200,7 @@ Partial Public Class CLS_D31_Sir
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(仕入データヘッダ　データNo[" & PI_DataNo & "])"
 
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     ' Unlike the update, the row count is not checked: deleting a header that does
                     ' not exist still returns 0.
                     Return 0
@@ -407,7 +407,7 @@ Partial Public Class CLS_D31_Sir
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(仕入データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
 
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     Return 0
 
                 Case Else

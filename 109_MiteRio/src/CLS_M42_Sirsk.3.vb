@@ -127,7 +127,7 @@ PROC_EXIT:
 
             'トランザクション開始
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> Com01Def.Com01Err.Normal Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If
@@ -413,7 +413,7 @@ PROC_EXIT:
             '書込み実行
             WK_Com01Err = m_Com01.RunSql(WK_Sql.ToString, 0)
             Select Case WK_Com01Err
-                Case Com01Def.Com01Err.Normal
+                Case Com01Def.Com01Err.Ok
                     GoTo PROC_NORMAL
 
                 ' A primary key clash here means the same code was inserted after the case check
@@ -470,7 +470,7 @@ PROC_EXIT:
             PO_ErrMsg = ""
             'トランザクション開始
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> Com01Def.Com01Err.Normal Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     GoTo PROC_EXIT
                 End If

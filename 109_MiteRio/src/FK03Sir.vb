@@ -430,7 +430,7 @@ Public Module FK03Sir
 
             AdpDs = New DataSet
             wkEcd = FK01.gcnnMain.ExecuteAdapter(wkSqlTxt, AdpDs, "")
-            If wkEcd <> Com01Def.Com01Err.Nml Then
+            If wkEcd <> Com01Def.Com01Err.Ok Then
                 If wkEcd = Com01Def.Com01Err.Inv Then
                     wkResult = 15
                     Exit Try

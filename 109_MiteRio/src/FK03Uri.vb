@@ -354,7 +354,7 @@ Public Module FK03Uri
             End If
             ds = New DataSet
             wkEx = gcnnMain.ExecuteAdapter(strSQL, ds, "")
-            If wkEx <> Com01Def.Com01Err.Succeed Then
+            If wkEx <> Com01Def.Com01Err.Ok Then
                 If wkEx = Com01Def.Com01Err.Inv Then
                     wkRtn = 15
                 Else

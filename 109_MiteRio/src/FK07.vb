@@ -160,7 +160,7 @@ Module FK07
             ADR = gcnnMain.ExecuteAdapter(SQLStr, DS, "")
             ' Sus is the only value treated as success. Inv means "no rows", and any other value
             ' is a failure.
-            If ADR <> Com01Def.Com01Err.Sus Then
+            If ADR <> Com01Def.Com01Err.Ok Then
                 If ADR = Com01Def.Com01Err.Inv Then
                     ' A Return inside Try still runs the Finally block, so the DataSet is disposed
                     ' on this path too.
@@ -450,7 +450,7 @@ Module FK07
             '■クエリー実行
             DS = New DataSet
             ADR = gcnnMain.ExecuteAdapter(SQLStr, DS, "")
-            If ADR <> Com01Def.Com01Err.Sus Then
+            If ADR <> Com01Def.Com01Err.Ok Then
                 If ADR = Com01Def.Com01Err.Inv Then
                     Return 15  '該当なし
                 End If
@@ -655,7 +655,7 @@ Module FK07
             '■クエリー実行
             DS = New DataSet
             ADR = gcnnMain.ExecuteAdapter(SQLStr, DS, "")
-            If ADR <> Com01Def.Com01Err.Sus Then
+            If ADR <> Com01Def.Com01Err.Ok Then
                 If ADR = Com01Def.Com01Err.Inv Then
                     Return 15  '該当なし
                 End If
@@ -857,7 +857,7 @@ Module FK07
             '■クエリー実行
             DS = New DataSet
             ADR = gcnnMain.ExecuteAdapter(SQLStr, DS, "")
-            If ADR <> Com01Def.Com01Err.Sus Then
+            If ADR <> Com01Def.Com01Err.Ok Then
                 If ADR = Com01Def.Com01Err.Inv Then
                     Return 15  '該当なし
                 End If
@@ -1084,7 +1084,7 @@ Module FK07
             '■クエリー実行
             DS = New DataSet
             ADR = gcnnMain.ExecuteAdapter(SQLStr, DS, "")
-            If ADR <> Com01Def.Com01Err.Sus Then
+            If ADR <> Com01Def.Com01Err.Ok Then
                 If ADR = Com01Def.Com01Err.Inv Then
                     Return 15  '該当なし
                 End If
@@ -1307,7 +1307,7 @@ Module FK07
             '■クエリー実行
             DS = New DataSet
             ADR = gcnnMain.ExecuteAdapter(SQLStr, DS, "")
-            If ADR <> Com01Def.Com01Err.Sus Then
+            If ADR <> Com01Def.Com01Err.Ok Then
                 If ADR = Com01Def.Com01Err.Inv Then
                     Return 15  '該当なし
                 End If

@@ -394,7 +394,7 @@ Public Module FK20
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(MakeSql_TokskZan(PI_SeqskCd), dsData, "")
 
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
 
                 ' Inv is treated as no data, not as an error. The method returns 0 with PO_Kin at
                 ' 0, and the movement after the cut-off is not summed.
@@ -487,7 +487,7 @@ Public Module FK20
 
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else
@@ -568,7 +568,7 @@ Public Module FK20
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(MakeSql_SirskZan(PI_SihskCd), dsData, "")
 
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
 
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
@@ -649,7 +649,7 @@ Public Module FK20
 
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else
@@ -727,7 +727,7 @@ Public Module FK20
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(MakeSql_SirskZan(PI_SihskCd), dsData, "")
 
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
 
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
@@ -803,7 +803,7 @@ Public Module FK20
 
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else
@@ -900,7 +900,7 @@ Public Module FK20
             '未落受手を集計取得
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else
@@ -988,7 +988,7 @@ Public Module FK20
             '未落支手を集計取得
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else
@@ -1061,7 +1061,7 @@ Public Module FK20
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(MakeSql_TokskZan(PI_SeqskCd), dsData, "")
 
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
 
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
@@ -1138,7 +1138,7 @@ Public Module FK20
 
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else
@@ -1218,7 +1218,7 @@ Public Module FK20
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(MakeSql_SirskZan(PI_SihskCd), dsData, "")
 
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
 
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
@@ -1294,7 +1294,7 @@ Public Module FK20
 
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else
@@ -1505,7 +1505,7 @@ Public Module FK20
                 '一部出荷残高集計処理
                 dsData = New DataSet
                 enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-                If enmSqlRet <> Com01Err.Nml Then
+                If enmSqlRet <> Com01Err.Ok Then
                     If enmSqlRet = Com01Err.Inv Then
                         intRet = 0 '異常なしデータなし
                     Else
@@ -1544,7 +1544,7 @@ Public Module FK20
 
             dsData = New DataSet
             enmSqlRet = gcnnMain.ExecuteAdapter(SBsql.ToString, dsData, "")
-            If enmSqlRet <> Com01Err.Nml Then
+            If enmSqlRet <> Com01Err.Ok Then
                 If enmSqlRet = Com01Err.Inv Then
                     intRet = 0 '異常なしデータなし
                 Else

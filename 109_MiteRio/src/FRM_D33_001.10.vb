@@ -617,7 +617,7 @@ Partial Public Class FRM_D33_001
             WW_Ret = gcnnMain.ExecuteAdapter(WW_SQLstr, WW_Dset, "")
             ' An Inv result returns PRC_INV_ERR with an empty message. Any other failure sets a
             ' message and returns -255.
-            If WW_Ret <> Com01Def.Com01Err.Norm0 Then
+            If WW_Ret <> Com01Def.Com01Err.Ok Then
                 If WW_Ret = Com01Def.Com01Err.Inv Then
                     GetChokusosaki_HindoMax = FK_PRC_SUB_SPR.PRC_INV_ERR
                 Else

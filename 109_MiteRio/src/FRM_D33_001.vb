@@ -103,15 +103,15 @@ Partial Public Class FRM_D33_001
     ''' <summary>仕入先マスタのプログラムID</summary>
     Private Const C_SIRMST_PGID As String = "M42"
     ''' <summary>仕入先マスタEXEファイル名</summary>
-    Private Const C_SIRMST_EXENAME As String = "SeldaFen_M42.exe"
+    Private Const C_SIRMST_EXENAME As String = "FkHb_M42.exe"
     ''' <summary>品名マスタのプログラムID</summary>
     Private Const C_HINMST_PGID As String = "M52"
     ''' <summary>品名マスタEXEファイル名</summary>
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
+    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
     ''' <summary>入出力明細テーブルのプログラムID</summary>
     Private Const C_NYULST_PGID As String = "DL31"
     ''' <summary>入出力明細テーブルEXEファイル名</summary>
-    Private Const C_NYULST_EXENAME As String = "SeldaFen_DL31.exe"
+    Private Const C_NYULST_EXENAME As String = "FkHb_DL31.exe"
 
 #Region "スタイル名"
     Private Const C_STYLENAME_CHK As String = "styChk"

@@ -48,7 +48,7 @@ Partial Public Class FRM_FK03_SIR
             wDs = New DataSet
             G_Com01Err = gcnnMain.ExecuteAdapter(wSQL, wDs, "")
 
-            If Not G_Com01Err = Com01Def.Com01Err.Scs Then
+            If Not G_Com01Err = Com01Def.Com01Err.Ok Then
                 '失敗
                 If G_Com01Err = Com01Def.Com01Err.Inv Then
                     ' Inv returns 15 and leaves PO_ErrMsg empty, unlike other read failures.

@@ -95,7 +95,7 @@ Partial Public Class FRM_FK03_SIR
     ''' selected slip, so they must be changed together.
     ''' </summary>
     Private Const C_SIRDSP_PGID As String = "D31S"
-    Private Const C_SIRDSP_EXENAME As String = "SeldaFen_D31S.exe"
+    Private Const C_SIRDSP_EXENAME As String = "FkHb_D31S.exe"
 
 #End Region
 

@@ -45,7 +45,7 @@ Partial Public Class FRM_FK03_URI
             Ret1 = FK01.gcnnMain.ExecuteAdapter(strSQL, Ds, "")
 
             ' Inv returns 15 with an empty message; any other non-Nml result keeps -255.
-            If Ret1 <> Com01Def.Com01Err.Nml Then
+            If Ret1 <> Com01Def.Com01Err.Ok Then
                 If Ret1 = Com01Def.Com01Err.Inv Then
                     'No file
                     ReadPgHandle = 15

@@ -16,9 +16,9 @@ Partial Public Class FRM_FK03_URI
     Private Const C_URIDSP_PGID As String = "D11S"
     ''' <summary>
     ''' The target EXE name is built from the program ID. With "D11S" it becomes
-    ''' "SeldaFen_D11S.exe", so changing C_URIDSP_PGID also changes which file is looked for.
+    ''' "FkHb_D11S.exe", so changing C_URIDSP_PGID also changes which file is looked for.
     ''' </summary>
-    Private Const C_URIDSP_EXENAME As String = "SeldaFen_" & C_URIDSP_PGID & ".exe" 'ターゲットEXE名
+    Private Const C_URIDSP_EXENAME As String = "FkHb_" & C_URIDSP_PGID & ".exe" 'ターゲットEXE名
 
 #End Region
 

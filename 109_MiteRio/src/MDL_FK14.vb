@@ -72,7 +72,7 @@ Module MDL_FK14
             '   抽出
             ' ''''''''''''''''''''''''''''''''''''''''''''''''''''
             com1Ret = gcnnMain.ExecuteAdapter(strSQL, SelDs, "")
-            If com1Ret <> Com01Def.Com01Err.Suc Then
+            If com1Ret <> Com01Def.Com01Err.Ok Then
                 If com1Ret = Com01Def.Com01Err.Inv Then
                     ' An Inv result returns 15 with an empty message. Other failures keep -255 and
                     ' set a message.

@@ -58,7 +58,7 @@ Public Class FRM_FK27_MAIL
 
         ' With a dropdown open, Esc and F5 must reach the dropdown rather than cancel or confirm
         ' the dialog.
-        If ControlHelpers.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             Exit Sub
         End If
 
@@ -231,7 +231,7 @@ Public Class FRM_FK27_MAIL
             With m_Mail
                 ' For any other MailKbn the recipient list is left empty.
                 Select Case .MailKbn
-                    Case CommonDefinitions2.genmMailKbn.Syanai
+                    Case FKDef.genmMailKbn.Syanai
                         ' The return value is ignored; a failure only shows up through PO_ErrMsg,
                         ' which the constructor checks.
                         SetCombo_Tanto(False, PO_ErrMsg, cboAtesaki)
@@ -245,7 +245,7 @@ Public Class FRM_FK27_MAIL
                             ' addresses were loaded.
                             cboAtesaki.SelectedIndex = -1
                         End If
-                    Case CommonDefinitions2.genmMailKbn.Toksk
+                    Case FKDef.genmMailKbn.Toksk
                         SetCombo_Toksk(False, PO_ErrMsg, cboAtesaki)
                         If cboAtesaki.Items.Count > 0 Then
                             ' PI_FirstBlank is False, so index 0 is a real address; for Toksk that
@@ -256,7 +256,7 @@ Public Class FRM_FK27_MAIL
                         Else
                             cboAtesaki.SelectedIndex = -1
                         End If
-                    Case CommonDefinitions2.genmMailKbn.Sirsk
+                    Case FKDef.genmMailKbn.Sirsk
                         SetCombo_Sirsk(False, PO_ErrMsg, cboAtesaki)
                         If cboAtesaki.Items.Count > 0 Then
                             cboAtesaki.SelectedIndex = 0
@@ -332,7 +332,7 @@ Public Class FRM_FK27_MAIL
         Dim oDs As DataSet = Nothing
         Dim iNum As Integer
         Dim iRecCnt As Integer
-        Dim oRet As CommonDefinitions.Com01Err
+        Dim oRet As Com01Def.Com01Err
         Dim oCboBox As Ctl_GcColorCombo
         Dim iLastBox As Integer
 
@@ -396,7 +396,7 @@ Public Class FRM_FK27_MAIL
                 PO_ErrMsg = "得意先マスタ、納入先マスタの読み込みに失敗しました。"
                 Exit Try
 
-            ElseIf oRet = CommonDefinitions.Com01Err.Inv Then
+            ElseIf oRet = Com01Def.Com01Err.Inv Then
                 iRtn = 15
                 PO_ErrMsg = "得意先マスタ、納入先マスタにデータが登録されていません。"
                 Exit Try
@@ -463,7 +463,7 @@ Public Class FRM_FK27_MAIL
         Dim oDs As DataSet = Nothing
         Dim iNum As Integer
         Dim iRecCnt As Integer
-        Dim oRet As CommonDefinitions.Com01Err
+        Dim oRet As Com01Def.Com01Err
         Dim oCboBox As Ctl_GcColorCombo
         Dim iLastBox As Integer
 
@@ -506,7 +506,7 @@ Public Class FRM_FK27_MAIL
                 PO_ErrMsg = "担当者マスタの読み込みに失敗しました。"
                 Exit Try
 
-            ElseIf oRet = CommonDefinitions.Com01Err.Inv Then
+            ElseIf oRet = Com01Def.Com01Err.Inv Then
                 iRtn = 15
                 PO_ErrMsg = "担当者マスタにデータが登録されていません。"
                 Exit Try
@@ -572,7 +572,7 @@ Public Class FRM_FK27_MAIL
         Dim oDs As DataSet = Nothing
         Dim iNum As Integer
         Dim iRecCnt As Integer
-        Dim oRet As CommonDefinitions.Com01Err
+        Dim oRet As Com01Def.Com01Err
         Dim oCboBox As Ctl_GcColorCombo
         Dim iLastBox As Integer
 
@@ -610,7 +610,7 @@ Public Class FRM_FK27_MAIL
                 PO_ErrMsg = "仕入先マスタの読み込みに失敗しました。"
                 Exit Try
 
-            ElseIf oRet = CommonDefinitions.Com01Err.Inv Then
+            ElseIf oRet = Com01Def.Com01Err.Inv Then
                 iRtn = 15
                 PO_ErrMsg = "仕入先マスタにデータが登録されていません。"
                 Exit Try
@@ -665,7 +665,7 @@ Public Class FRM_FK27_MAIL
         Public Reply As String
         Public Kenmei As String
         Public Body As String
-        Public MailKbn As CommonDefinitions2.genmMailKbn
+        Public MailKbn As FKDef.genmMailKbn
         Public TokskCd As String
         Public SirskCd As String
         Public NonyuskCd As String
@@ -682,7 +682,7 @@ Public Class FRM_FK27_MAIL
             Reply = ""
             Kenmei = ""
             Body = ""
-            MailKbn = CommonDefinitions2.genmMailKbn.Syanai
+            MailKbn = FKDef.genmMailKbn.Syanai
             TokskCd = ""
             SirskCd = ""
             NonyuskCd = ""

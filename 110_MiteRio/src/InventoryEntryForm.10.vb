@@ -1,5 +1,5 @@
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '-------------------------------------------------------------------------------
     '  定数定義
@@ -105,7 +105,7 @@ Partial Public Class InventoryEntryForm
                     Call SubChangeMode(MyMode.AddSelectWarehouse)
                     ' With manual slip numbering, focus returns to the slip number. Otherwise it
                     ' goes to the processing type.
-                    If m_Saiban.SAIBANHOU = CommonDefinitions2.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         objNextFocus = txtDenNo
                     Else
                         objNextFocus = cboSyoriKbn
@@ -225,7 +225,7 @@ Partial Public Class InventoryEntryForm
             FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             '伝票No
-            If m_Saiban.SAIBANHOU = CommonDefinitions2.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 If txtDenNo.Text = "" Then
                     PO_FocusCtl = txtDenNo
                     PO_ErrMsg = "伝票Noを入力して下さい。"

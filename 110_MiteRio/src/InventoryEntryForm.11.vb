@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " 定数, 変数(メンバ) "
 
@@ -26,7 +26,7 @@ Partial Public Class InventoryEntryForm
             PO_FocusCtl = Nothing
             PO_ErrMsg = ""
 
-            Call MasterCommon.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            Call FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             ' In quick edit the number comes from m_Target, so an empty box is allowed.
             If Not PI_IsQuickEdit AndAlso
@@ -129,7 +129,7 @@ Partial Public Class InventoryEntryForm
 
 
             'Log出力
-            Call MasterCommon.FK01_WriteOpeLog("表示", "入出庫No: " & txtDenNo.Text & ", 処理区分: " & cboSyoriKbn.Text & ", 伝票日付: " & m_NskNew.DEN_YMD)
+            Call FK01.FK01_WriteOpeLog("表示", "入出庫No: " & txtDenNo.Text & ", 処理区分: " & cboSyoriKbn.Text & ", 伝票日付: " & m_NskNew.DEN_YMD)
 
             ' In edit modes a failed check blocks value edits, row add/delete/move and the DB
             ' update. In every other mode only the DB update is blocked. The lower-bound,
@@ -425,7 +425,7 @@ Partial Public Class InventoryEntryForm
         Dim WW_DenkuCd As String
         Dim WW_DenkuCdIdx As Integer
         Dim WW_Str As String
-        Dim WW_G_HouCD As CommonDefinitions2.genmGenkaHou
+        Dim WW_G_HouCD As FKDef.genmGenkaHou
         Dim WW_GenkaTnk As Decimal
         Dim WW_HGenkaTnk As Decimal
         Dim WW_ZaikoJuryoTnk As Decimal
@@ -454,7 +454,7 @@ Partial Public Class InventoryEntryForm
                 For WW_IntVal = 0 To (WW_SprtRowMax - (.DanSuu - 1)) Step .DanSuu
                     WW_G_TanSumiFl = SpdComm.GetCellValue_Boolean(spd1_Main, WW_IntVal + .Fld(0).Dan, .Fld(0).Retu)
                     WW_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, WW_IntVal + .Fld(23).Dan, .Fld(23).Retu)
-                    WW_DenkuCdIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, WW_DenkuCd)
+                    WW_DenkuCdIdx = FK07.FK07_GetDenkuIdx(m_Denku, WW_DenkuCd)
                     WW_Str = SpdComm.GetCellValue_String(spd1_Main, WW_IntVal + .Fld(2).Dan, .Fld(2).Retu)
                     WW_G_TanTar = SpdComm.GetCellValue_String(spd1_Main, WW_IntVal + .Fld(10).Dan, .Fld(10).Retu)
                     WW_G_HouCD = SpdComm.GetCellValue_Integer(spd1_Main, WW_IntVal + .Fld(31).Dan, .Fld(31).Retu)
@@ -468,7 +468,7 @@ Partial Public Class InventoryEntryForm
                         AndAlso WW_G_HouCD <> Nothing Then
 
                         Select Case WW_G_HouCD
-                            Case CommonDefinitions2.genmGenkaHou.LastSir, CommonDefinitions2.genmGenkaHou.TyouSyuZaiko, CommonDefinitions2.genmGenkaHou.TyouSyuStd
+                            Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.TyouSyuZaiko, FKDef.genmGenkaHou.TyouSyuStd
                                 WW_GenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, WW_IntVal + .Fld(34).Dan, .Fld(34).Retu)
                             Case Else
                                 '基本的に何もしない

@@ -7,7 +7,7 @@ Imports GrapeCity.Win.Editors.Fields
 
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "インスタンス変数"
@@ -42,7 +42,7 @@ Partial Public Class InventoryEntryForm
 
         Dim RtnSts As Integer = -255
 
-        Dim Com01Err As CommonDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim SQL_SENTENCE As String
         Dim DsFK13 As DataSet = Nothing
         Dim strKjnYmd As String = ""
@@ -123,18 +123,18 @@ Partial Public Class InventoryEntryForm
             SQL_SENTENCE = SQL_SENTENCE & "WHERE "
             ' Single quotes are doubled so the code stays inside the SQL literal.
             SQL_SENTENCE = SQL_SENTENCE & " M53.HIN_CD = '" & Replace(PI_HinCd, "'", "''") & "' AND "
-            SQL_SENTENCE = SQL_SENTENCE & " M53.KAISYA_CD = '" & Replace(MasterCommon.gstrKaiCd, "'", "''") & "' "
+            SQL_SENTENCE = SQL_SENTENCE & " M53.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             SQL_SENTENCE = SQL_SENTENCE & "ORDER BY "
             SQL_SENTENCE = SQL_SENTENCE & " M53.SOUKO_CD "
 
             ''商品マスタの検索
             DsFK13 = New DataSet
-            Com01Err = MasterCommon.gcnnMain.ExecuteAdapter(SQL_SENTENCE, DsFK13, "")
+            Com01Err = FK01.gcnnMain.ExecuteAdapter(SQL_SENTENCE, DsFK13, "")
 
             ''結果の判定
             If Com01Err <> 0 Then
                 ''対象データなしの場合
-                If Com01Err = CommonDefinitions.Com01Err.Inv Then
+                If Com01Err = Com01Def.Com01Err.Inv Then
                     ''戻り値を設定して抜ける
                     RtnSts = 15
                     ' The positive 15 means no warehouse rows. ShowZaikoBox checks only for < 0,
@@ -286,7 +286,7 @@ Partial Public Class InventoryEntryForm
         ''グローバル変数にアクセスするので注意する事。
 
         Dim RtnSts As Integer = -255
-        Dim Com01Err As CommonDefinitions.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
 
         Dim SQL_SENTENCE As String
         Dim Ds_M52 As DataSet = Nothing
@@ -314,16 +314,16 @@ Partial Public Class InventoryEntryForm
             SQL_SENTENCE = SQL_SENTENCE & "   M52.JIGYOU_CD = M20.JIGYOU_CD) "
             SQL_SENTENCE = SQL_SENTENCE & "WHERE "
             SQL_SENTENCE = SQL_SENTENCE & " M52.HIN_CD = '" & Replace(PI_HinCd, "'", "''") & "' AND "
-            SQL_SENTENCE = SQL_SENTENCE & " M52.KAISYA_CD = '" & Replace(MasterCommon.gstrKaiCd, "'", "''") & "' "
+            SQL_SENTENCE = SQL_SENTENCE & " M52.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             ''商品マスタの検索
             Ds_M52 = New DataSet
-            Com01Err = MasterCommon.gcnnMain.ExecuteAdapter(SQL_SENTENCE, Ds_M52, "")
+            Com01Err = FK01.gcnnMain.ExecuteAdapter(SQL_SENTENCE, Ds_M52, "")
 
             ''結果の判定
             If Com01Err <> 0 Then
                 ''対象データなしの場合
-                If Com01Err = CommonDefinitions.Com01Err.Inv Then
+                If Com01Err = Com01Def.Com01Err.Inv Then
                     ''戻り値を設定して抜ける
                     RtnSts = 15
                     ' 15 is the positive not-found result. CalcAllZaiko stops only on a negative

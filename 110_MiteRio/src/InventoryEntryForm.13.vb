@@ -11,7 +11,7 @@ Imports FKCOM.FK13
 
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Function ShowLotZaikoBox(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean, ByRef PO_SelLot As FK13Lot.SelectedLot, ByVal PI_KeyDownF3 As Boolean) As Integer
 
@@ -78,7 +78,7 @@ Partial Public Class InventoryEntryForm
                 ' True when the lot has no actual stock in the unit chosen by gunyTANA_SUR_KBN:
                 ' JituJur in Jur mode, JituSur otherwise. Only such depleted lots are candidates
                 ' for hiding.
-                If ((MasterCommon.gunyTANA_SUR_KBN = CommonDefinitions2.genmTanaSurKbn.Jur) OrElse (TmpArg.LotLst(Idx).JituSur <= 0)) AndAlso ((MasterCommon.gunyTANA_SUR_KBN <> CommonDefinitions2.genmTanaSurKbn.Jur) OrElse (TmpArg.LotLst(Idx).JituJur <= 0)) Then
+                If ((FK01.gunyTANA_SUR_KBN = FKDef.genmTanaSurKbn.Jur) OrElse (TmpArg.LotLst(Idx).JituSur <= 0)) AndAlso ((FK01.gunyTANA_SUR_KBN <> FKDef.genmTanaSurKbn.Jur) OrElse (TmpArg.LotLst(Idx).JituJur <= 0)) Then
 
                     ' A lot with LOT_RENBAN 0 is never hidden, even when empty.
                     If TmpArg.LotLst(Idx).LOT_RENBAN <> 0 Then
@@ -91,9 +91,9 @@ Partial Public Class InventoryEntryForm
 
                                 ' An unparsable voucher date throws here; the Catch reports it and
                                 ' the function returns -255.
-                                FirstDate = Date.Parse(DateFormatter.Com06_DayFmt(txtDenYmd.Text))
+                                FirstDate = Date.Parse(Com06.Com06_DayFmt(txtDenYmd.Text))
                                 WRK_LOT_IN_YMD = ""
-                                FirstDate = FirstDate.AddDays(MasterCommon.gunyNISSU_LOT_DISP * -1)
+                                FirstDate = FirstDate.AddDays(FK01.gunyNISSU_LOT_DISP * -1)
                                 WRK_LOT_IN_YMD = FirstDate.ToString("yyyyMMdd")
 
                                 ' With F3, an empty lot is hidden only if its receipt date is
@@ -102,8 +102,8 @@ Partial Public Class InventoryEntryForm
                                 ' voucher date. Both sides are yyyyMMdd strings, so string order
                                 ' matches date order.
                                 If (TmpArg.LotLst(Idx).LOT_IN_YMD < WRK_LOT_IN_YMD) Or _
-                                   (((MasterCommon.gunyTANA_SUR_KBN <> CommonDefinitions2.genmTanaSurKbn.Jur) AndAlso (TmpArg.LotLst(Idx).JituSur > 0)) OrElse _
-                                   ((MasterCommon.gunyTANA_SUR_KBN = CommonDefinitions2.genmTanaSurKbn.Jur) AndAlso (TmpArg.LotLst(Idx).JituJur > 0))) Then
+                                   (((FK01.gunyTANA_SUR_KBN <> FKDef.genmTanaSurKbn.Jur) AndAlso (TmpArg.LotLst(Idx).JituSur > 0)) OrElse _
+                                   ((FK01.gunyTANA_SUR_KBN = FKDef.genmTanaSurKbn.Jur) AndAlso (TmpArg.LotLst(Idx).JituJur > 0))) Then
                                     TmpArg.LotLst.RemoveAt(Idx)
                                 End If
 
@@ -256,7 +256,7 @@ Exit_Function:
                     ' Only 8-character yyyyMMdd values are reformatted; other values, including
                     ' empty ones, are shown as stored.
                     If TmpData.Fld_2.Length = 8 Then
-                        TmpData.Fld_2 = DateFormatter.ToYMDFormat(TmpData.Fld_2, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        TmpData.Fld_2 = Com06.ToYMDFormat(TmpData.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
 
                     TmpData.Fld_3 = PI_DataLst(Idx).DENKU_RM

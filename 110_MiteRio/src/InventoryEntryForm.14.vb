@@ -1,5 +1,5 @@
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "***** メンバー *****"
 
@@ -55,7 +55,7 @@ Partial Public Class InventoryEntryForm
 
                     ' The per-pack and case quantity cells are filled only when this setting is
                     ' Ari. Otherwise they keep whatever the new row was given.
-                    If AppGlobals.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                         SetCellValue_Decimal(spd1_Main, nBaseRowPos + .Fld(11).Dan, .Fld(11).Retu, PI_Bd(nRowCnt).IRI_SUR, False)
                         SetCellValue_Decimal(spd1_Main, nBaseRowPos + .Fld(12).Dan, .Fld(12).Retu, PI_Bd(nRowCnt).CASE_SUR, False)
                     End If
@@ -224,7 +224,7 @@ Partial Public Class InventoryEntryForm
                 Else
                     '行のセルを編集可に
                     With spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(0).Retu + 1, PI_FirstRow + m_SpdInfo.DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1)
-                        .BackColor = ControlHelpers.lockedBackColor
+                        .BackColor = CtlDef.lockedBackColor
                     End With
                     '必須セル色付け
                     SpdSetCellState_OneLine(PI_FirstRow)

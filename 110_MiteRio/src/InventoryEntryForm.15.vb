@@ -1,5 +1,5 @@
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -39,7 +39,7 @@ Partial Public Class InventoryEntryForm
                 o_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu)
                 ' This index chooses the sign factors applied below. A lookup failure ends up in
                 ' the Catch as a message box.
-                wDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, o_Denku)
+                wDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, o_Denku)
 
                 wFld2Value = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu)
 

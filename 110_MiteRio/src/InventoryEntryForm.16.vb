@@ -1,5 +1,5 @@
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     '======================================================================================
     'クラス内宣言
     '======================================================================================
@@ -17,7 +17,7 @@ Partial Public Class InventoryEntryForm
     ''' <param name="PI_RefreshTotal">合計処理実行フラグ</param>
     ''' <remarks></remarks>
     Private Sub SpdInput_On_HinCd_Input(PI_FirstRow As Integer,
-                                        PI_HinStruct As MasterLookup.gtypHin_Rec,
+                                        PI_HinStruct As FK02.gtypHin_Rec,
                                         Optional ByVal PI_RefreshTotal As Boolean = True)
         ' Every item value is written into the grid before SpdInput_On_Sur, the row's input state,
         ' row appending and totals run, in that order.
@@ -54,7 +54,7 @@ Partial Public Class InventoryEntryForm
 
                 '電区
                 '電区コード→インデックス取得
-                r_denkuCount = DenkuLookup.FK07_GetDenkuIdx(m_Denku, _
+                r_denkuCount = FK07.FK07_GetDenkuIdx(m_Denku, _
                                                      SpdComm.GetCellValue_String(spd1_Main, _
                                                                             PI_FirstRow + .Fld(23).Dan, _
                                                                             .Fld(23).Retu _
@@ -210,7 +210,7 @@ Partial Public Class InventoryEntryForm
                                        .Fld(24).Retu,
                                        Trim(PI_HinStruct.HIN_SYU_CD_NSK))
                 '品種マスタからの情報
-                r_hinsyuCount = DenkuLookup.FK07_GetHinsyuIdx(m_Hinsyu, _
+                r_hinsyuCount = FK07.FK07_GetHinsyuIdx(m_Hinsyu, _
                                                        Trim(PI_HinStruct.HIN_SYU_CD_NSK))           '品種区分
                 '品種バンドル
                 SpdComm.SetCellValue_Integer(spd1_Main, _

@@ -1,5 +1,5 @@
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------------------------------
     '定数定義
@@ -228,7 +228,7 @@ Partial Public Class InventoryEntryForm
         Dim strTaniKbn As String    '単位区分
         Dim decSur As Decimal       '数量
         Dim decTnkHsuu As Decimal   '単価_小数点以下桁数
-        Dim kngHsuFl As CommonDefinitions2.genmKngHsuFl  '金額端数処理区分
+        Dim kngHsuFl As FKDef.genmKngHsuFl  '金額端数処理区分
         Dim decJyuuRyou As Decimal          '重量
         Dim decGTanka As Decimal            '原単価
 
@@ -299,7 +299,7 @@ Partial Public Class InventoryEntryForm
         Dim decSur As Decimal       '数量
         Dim decTanka As Decimal     '単価
         Dim decTnkHsuu As Decimal   '単価_小数点以下桁数
-        Dim kngHsuFl As CommonDefinitions2.genmKngHsuFl  '金額端数処理区分
+        Dim kngHsuFl As FKDef.genmKngHsuFl  '金額端数処理区分
         Dim decJyuuRyou As Decimal          '重量
 
         Try
@@ -360,7 +360,7 @@ Partial Public Class InventoryEntryForm
     ''' <param name="PI_HinStruct">課税区分目的の品名マスタ項目</param>
     ''' <remarks></remarks>
     Private Sub SpdInput_On_GTankaFl(ByVal PI_FirstRow As Integer,
-                             ByVal PI_HinStruct As MasterLookup.gtypHin_Rec)
+                             ByVal PI_HinStruct As FK02.gtypHin_Rec)
 
         Dim strWk As String = ""
         Dim bIsUpdCell As Boolean = False
@@ -371,8 +371,8 @@ Partial Public Class InventoryEntryForm
         Dim decTnk As Decimal       '単価
         Dim decKin As Decimal       '標準原価単価
         Dim strTanniKbn As String = "P"    '単位区分
-        Dim strGenkaHou As CommonDefinitions2.genmGenkaHou = CommonDefinitions2.genmGenkaHou.Lot  '原価方法
-        Dim strKngHsuFl As CommonDefinitions2.genmKngHsuFl '金額端数処理区分
+        Dim strGenkaHou As FKDef.genmGenkaHou = FKDef.genmGenkaHou.Lot  '原価方法
+        Dim strKngHsuFl As FKDef.genmKngHsuFl '金額端数処理区分
         Dim decJuryoutanka As Decimal  '在庫単価
         Dim l_taisyosouko As String = ""
 
@@ -391,14 +391,14 @@ Partial Public Class InventoryEntryForm
                 End If
 
 
-                Dim lotfl As CommonDefinitions2.genmLotFl
+                Dim lotfl As FKDef.genmLotFl
 
                 '電区名を取得するための電区区分を取得する
                 With m_SpdInfo.Fld(genmSpdCol.DenKuKbn)
                     strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 'IndexNoを取得
-                Call DenkuLookup.FK07_GetDenkuIdx(m_Denku, strDenkuCd)
+                Call FK07.FK07_GetDenkuIdx(m_Denku, strDenkuCd)
 
                 '商品CD
                 With m_SpdInfo.Fld(genmSpdCol.SyouhnCD)
@@ -462,7 +462,7 @@ Partial Public Class InventoryEntryForm
                 End With
 
                 'LOT区分がLOTであり、LOT連番がBlankでも０でもないならば、単価にLOT.原単価、重量単価にLOT.原重量単価をセットする。
-                If lotfl = CommonDefinitions2.genmLotFl.Normal And strGenkaHou = CommonDefinitions2.genmGenkaHou.StandardCost Then
+                If lotfl = FKDef.genmLotFl.Normal And strGenkaHou = FKDef.genmGenkaHou.StandardCost Then
                     If strTanniKbn = "K" Then
                         decKin = PI_HinStruct.HGEN_JUR_TNK_NUKI
                     Else
@@ -476,7 +476,7 @@ Partial Public Class InventoryEntryForm
                     End With
                     decTnk = decKin
 
-                ElseIf lotfl = CommonDefinitions2.genmLotFl.Normal And (strGenkaHou = CommonDefinitions2.genmGenkaHou.LastSir Or strGenkaHou = CommonDefinitions2.genmGenkaHou.MonthAvg Or strGenkaHou = CommonDefinitions2.genmGenkaHou.SoukoMovingAvg) Then
+                ElseIf lotfl = FKDef.genmLotFl.Normal And (strGenkaHou = FKDef.genmGenkaHou.LastSir Or strGenkaHou = FKDef.genmGenkaHou.MonthAvg Or strGenkaHou = FKDef.genmGenkaHou.SoukoMovingAvg) Then
                     If strTanniKbn = "K" Then
                         decJuryoutanka = PI_HinStruct.ZAIKO_JUR_TNK_NUKI
                     Else
@@ -486,7 +486,7 @@ Partial Public Class InventoryEntryForm
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decJuryoutanka, False)
                     End With
                     decTnk = decJuryoutanka
-                ElseIf lotfl = CommonDefinitions2.genmLotFl.Lot AndAlso Not intWkLotRenban = 0 Then
+                ElseIf lotfl = FKDef.genmLotFl.Lot AndAlso Not intWkLotRenban = 0 Then
                     Dim zaiukoArg As FK13Lot.gtypFK13LotZaikoArg
                     zaiukoArg = New FK13Lot.gtypFK13LotZaikoArg
                     zaiukoArg.Initialize()
@@ -560,7 +560,7 @@ Partial Public Class InventoryEntryForm
         Dim bIsUpdCell As Boolean = False
 
         Dim strTaniKbn As String    '単位区分
-        Dim kngHsuFl As CommonDefinitions2.genmKngHsuFl  '金額端数処理区分
+        Dim kngHsuFl As FKDef.genmKngHsuFl  '金額端数処理区分
         Dim decTanka As Decimal     '単価
         Dim decSur As Decimal       '数量
         Dim decJuuryou As Decimal   ' 重量

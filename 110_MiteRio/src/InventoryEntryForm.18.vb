@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数・キャッシュ定義"
 
@@ -32,16 +32,16 @@ Partial Public Class InventoryEntryForm
             Dim CaseSu As Integer
             Dim IdouBi As Integer
             Dim DenKbn As String
-            Dim LotFl As CommonDefinitions2.genmLotFl
-            Dim GenkaHouId As CommonDefinitions2.genmGenkaHou
+            Dim LotFl As FKDef.genmLotFl
+            Dim GenkaHouId As FKDef.genmGenkaHou
 
 
             With Me.m_SpdInfo
 
                 DenKbn = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu)
                 Dim sSYOHIN_CD As String = SpdComm.GetCellValue_String(Me.spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu)
-                LotFl = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu), CommonDefinitions2.genmLotFl)
-                GenkaHouId = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu), CommonDefinitions2.genmGenkaHou)
+                LotFl = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(27).Dan, .Fld(27).Retu), FKDef.genmLotFl)
+                GenkaHouId = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu), FKDef.genmGenkaHou)
                 IriSu = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(35).Dan, .Fld(35).Retu)
                 CaseSu = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(36).Dan, .Fld(36).Retu)
                 IdouBi = SpdComm.GetCellValue_Integer(Me.spd1_Main, PI_FirstRow + .Fld(37).Dan, .Fld(37).Retu)
@@ -83,7 +83,7 @@ Partial Public Class InventoryEntryForm
 
                     ' Fld(11) and Fld(12) are only touched when the irisu/case setting is Ari.
                     ' Otherwise they keep their current state.
-                    If MasterCommon.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then    '入数ケース管理
+                    If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then    '入数ケース管理
 
                         SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, False)    '入数
                         SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, False)   'ケース
@@ -106,7 +106,7 @@ Partial Public Class InventoryEntryForm
                     End If
                     SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(3).Dan, .Fld(3).Retu, True)
                     SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu, True)
-                    If MasterCommon.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then    '入数ケース管理
+                    If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then    '入数ケース管理
                         SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, True)    '入数
                         SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, True)   'ケース
                     End If
@@ -125,7 +125,7 @@ Partial Public Class InventoryEntryForm
                         ' For types other than 711 and 710, amount and tax are editable unless the
                         ' cost method is SoukoMovingAvg. 711 always opens them and 710 always
                         ' locks them.
-                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, GenkaHouId <> CommonDefinitions2.genmGenkaHou.SoukoMovingAvg)  '金額
+                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, GenkaHouId <> FKDef.genmGenkaHou.SoukoMovingAvg)  '金額
                     End If
 
                     If DenKbn = "711" Then
@@ -133,7 +133,7 @@ Partial Public Class InventoryEntryForm
                     ElseIf DenKbn = "710" Then
                         SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, False)
                     Else
-                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, GenkaHouId <> CommonDefinitions2.genmGenkaHou.SoukoMovingAvg)    '消費税
+                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(18).Dan, .Fld(18).Retu, GenkaHouId <> FKDef.genmGenkaHou.SoukoMovingAvg)    '消費税
                     End If
 
                     SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(10).Dan, .Fld(10).Retu, True)
@@ -145,10 +145,10 @@ Partial Public Class InventoryEntryForm
                         ' For 711, Fld(7) and Fld(9) open only for lot-managed products whose
                         ' three values sum to zero. Other types except 713 follow the lot flag for
                         ' Fld(7) and always lock Fld(9).
-                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, (LotFl = CommonDefinitions2.genmLotFl.Lot AndAlso IriSu + CaseSu + IdouBi = 0))    '状態
-                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, (LotFl = CommonDefinitions2.genmLotFl.Lot AndAlso IriSu + CaseSu + IdouBi = 0))
+                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, (LotFl = FKDef.genmLotFl.Lot AndAlso IriSu + CaseSu + IdouBi = 0))    '状態
+                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, (LotFl = FKDef.genmLotFl.Lot AndAlso IriSu + CaseSu + IdouBi = 0))
                     Else
-                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, (LotFl = CommonDefinitions2.genmLotFl.Lot))
+                        SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, (LotFl = FKDef.genmLotFl.Lot))
                         SpdComm.SetCellState_Editable(Me.spd1_Main, PI_FirstRow + .Fld(9).Dan, .Fld(9).Retu, False)
                     End If
 
@@ -334,7 +334,7 @@ Partial Public Class InventoryEntryForm
         ' Clears only this line's cells and does not recompute the total. RefreshTotal does that
         ' afterwards.
         With Me.m_SpdInfo
-            If MasterCommon.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(11).Dan, .Fld(11).Retu, Decimal.Zero, False)
                 SpdComm.SetCellValue_Decimal(Me.spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, Decimal.Zero, False)
             End If
@@ -356,7 +356,7 @@ Partial Public Class InventoryEntryForm
         Dim dcmSur As Decimal = Nothing
         Try
             '数量
-            dcmSur = CType(CommonRounding.COM07_RoundDecimal(PI_IriSur * PI_CaseSur, MasterCommon.gKetaSUR_SYOSU_CALC, CommonRounding.Com07_RoundKbn.UpDown, False), Decimal)
+            dcmSur = CType(Com07.COM07_RoundDecimal(PI_IriSur * PI_CaseSur, FK01.gKetaSUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False), Decimal)
 
             '数値オーバーフローおよび許容値外をチェック
             If -9999999 <= dcmSur AndAlso dcmSur <= 9999999 Then
@@ -388,7 +388,7 @@ Partial Public Class InventoryEntryForm
     End Sub
 
 
-    Private Sub AutoCalc_Kin(ByVal PI_GTankaFl As String, ByVal PI_Sur As Decimal, ByVal PI_Jur As Decimal, ByVal PI_Tanka As Decimal, ByVal PI_KngHsuFl As CommonDefinitions2.genmKngHsuFl, ByRef PO_Kin As Decimal)
+    Private Sub AutoCalc_Kin(ByVal PI_GTankaFl As String, ByVal PI_Sur As Decimal, ByVal PI_Jur As Decimal, ByVal PI_Tanka As Decimal, ByVal PI_KngHsuFl As FKDef.genmKngHsuFl, ByRef PO_Kin As Decimal)
         Dim strErrMsg As String = ""
 
         Dim bIsOverflow As Boolean = False
@@ -398,9 +398,9 @@ Partial Public Class InventoryEntryForm
             If PI_GTankaFl = "K" Then
                 ' Rounded to whole units. The rounding kind is a direct cast of PI_KngHsuFl, so
                 ' both enums must keep matching values.
-                dcmKin = CType(CommonRounding.COM07_RoundDecimal(PI_Jur * PI_Tanka, 0, CType(PI_KngHsuFl, CommonRounding.Com07_RoundKbn), False), Decimal)
+                dcmKin = CType(Com07.COM07_RoundDecimal(PI_Jur * PI_Tanka, 0, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), False), Decimal)
             Else
-                dcmKin = CType(CommonRounding.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, CType(PI_KngHsuFl, CommonRounding.Com07_RoundKbn), False), Decimal)
+                dcmKin = CType(Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, CType(PI_KngHsuFl, Com07.Com07_RoundKbn), False), Decimal)
             End If
 
             '数値オーバーフローおよび許容値外をチェック

@@ -519,8 +519,8 @@ Partial Public Class InventoryEntryForm
 
             '転記画面の項目-->typ構造体へセット
             With m_NskNew
-                .KAISYA_CD = MasterCommon.gstrKaiCd
-                intRtnCode = MasterCommon.FK01_CalcKessanYmd(txtDenYmd.Text, .SETL_YMD)
+                .KAISYA_CD = FK01.gstrKaiCd
+                intRtnCode = FK01.FK01_CalcKessanYmd(txtDenYmd.Text, .SETL_YMD)
                 If intRtnCode <> 0 Then
                     If intRtnCode = -100 Then
                         PO_ErrMsg = "登録されている販売年度情報の最古の決算期より古い日付を" & vbCrLf _
@@ -528,7 +528,7 @@ Partial Public Class InventoryEntryForm
                     End If
                     Exit Try
                 End If
-                MasterCommon.FK01_CalcMonSimYmd(txtDenYmd.Text, .MON_SIMYMD)
+                FK01.FK01_CalcMonSimYmd(txtDenYmd.Text, .MON_SIMYMD)
                 .DEN_YMD = txtDenYmd.Text
                 If cboSyoriKbn.SelectedIndex = GetSyoriKbnIdx("711") Then '711:入庫（商品売上）　出庫日=入庫日にする
                     .OUT_YMD = txtInYmd.Text
@@ -554,7 +554,7 @@ Partial Public Class InventoryEntryForm
                 .DENH_FL = 0 '控フラグ
                 .INPMAN = gstrInpMan '入力者コード
 
-                .DENKU_RM = m_DenkuNskAll(DenkuLookup.FK07_GetDenkuIdx(m_DenkuNskAll, .DENKU_CD)).DENKU_RM
+                .DENKU_RM = m_DenkuNskAll(FK07.FK07_GetDenkuIdx(m_DenkuNskAll, .DENKU_CD)).DENKU_RM
                 .SYUSOUKO_RM = m_SyuSouko.SOUKO_RM
                 .SYUSOUKO_JIGYOU_CD = m_SyuSouko.JIGYOU_CD
                 .NYUSOUKO_RM = m_NyuSouko.SOUKO_RM

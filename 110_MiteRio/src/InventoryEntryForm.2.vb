@@ -56,12 +56,12 @@ Partial Public Class InventoryEntryForm
             If Me.SpdMakeNamedStyle(strMsgTmp) <> RTN_OK Then Exit Sub
             If Me.SetSpdInfo(strMsgTmp) <> RTN_OK Then Exit Sub
             With m_Kengen
-                .Syokai = MasterCommon.FK01_Kengen_CanSyokai(-1)
-                .Add = MasterCommon.FK01_Kengen_CanAdd(-1)
-                .Edit = MasterCommon.FK01_Kengen_CanEdit(-1)
-                .Delete = MasterCommon.FK01_Kengen_CanDelete(-1)
+                .Syokai = FK01.FK01_Kengen_CanSyokai(-1)
+                .Add = FK01.FK01_Kengen_CanAdd(-1)
+                .Edit = FK01.FK01_Kengen_CanEdit(-1)
+                .Delete = FK01.FK01_Kengen_CanDelete(-1)
             End With
-            Me._voucherManager = New StockMovementClass(MasterCommon.gcnnMain)
+            Me._voucherManager = New StockMovementClass(FK01.gcnnMain)
             Me.titleMenu.Visible = True
             Me.SetMyTitleMenu()
         Catch ex As Exception
@@ -91,7 +91,7 @@ Partial Public Class InventoryEntryForm
 
         Try
             ' Only negative results abort here; zero or positive results continue.
-            i_ErrNum = MasterCommon.FK01_UpdateActivePG(MasterCommon.gstrPgID, Me.Handle, strMsgTmp)
+            i_ErrNum = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMsgTmp)
             If i_ErrNum < 0 Then
                 Exit Sub
             End If
@@ -99,7 +99,7 @@ Partial Public Class InventoryEntryForm
             i_ErrNum = Me.SetShortcutsAll(strMsgTmp)
             If i_ErrNum <> RTN_OK Then Exit Sub
 
-            i_ErrNum = CommonUtility.Com05_IniGet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "spdWidth", strIniVal)
+            i_ErrNum = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", strIniVal)
             If i_ErrNum = RTN_OK Then
                 Dim pa As String() = strIniVal.Split(","c)
                 For nCol As Integer = 0 To Me.MainSpread.ActiveSheet.ColumnCount - 1
@@ -112,9 +112,9 @@ Partial Public Class InventoryEntryForm
                 Next
 
             End If
-            i_ErrNum = MasterLookup.FK02_Search_Tanto(MasterCommon.gstrInpMan, False, MasterLookup.UsageKind.SiyoAll, "", "")
+            i_ErrNum = FK02.FK02_Search_Tanto(FK01.gstrInpMan, False, FK02.UsageKind.SiyoAll, "", "")
             If i_ErrNum = RTN_OK Then
-                m_InpMan = MasterLookup.gusrFK02_Tanto
+                m_InpMan = FK02.gusrFK02_Tanto
             Else
                 ' Only error 15 gets a message. Any other failure exits silently and the screen
                 ' goes to InitErr.
@@ -128,7 +128,7 @@ Partial Public Class InventoryEntryForm
             If i_ErrNum <> RTN_OK Then Exit Sub
 
             '伝区
-            i_ErrNum = DenkuLookup.FK07_SetDenkuLst("7", m_DenkuNskAll, Nothing, strMsgTmp)
+            i_ErrNum = FK07.FK07_SetDenkuLst("7", m_DenkuNskAll, Nothing, strMsgTmp)
             If i_ErrNum <> RTN_OK Then
                 If i_ErrNum = 15 Then
                     strMsgTmp = "システムエラーです。" & Chr(13) & Chr(10) & "（伝区マスタのデータが不足しています。）"
@@ -136,32 +136,32 @@ Partial Public Class InventoryEntryForm
                 Exit Sub
             End If
 
-            i_ErrNum = DenkuLookup.FK07_SetHinsyuLst("7", m_Hinsyu, cboEditor_Hinsyu, strMsgTmp, , True)
+            i_ErrNum = FK07.FK07_SetHinsyuLst("7", m_Hinsyu, cboEditor_Hinsyu, strMsgTmp, , True)
             ' Only results below RTN_OK abort these three lists, while the Denku list above
             ' requires exactly RTN_OK.
             If i_ErrNum < RTN_OK Then Exit Sub
-            i_ErrNum = DenkuLookup.FK07_SetTaniLst(m_Tani, cboEditor_Tani, strMsgTmp, , True)
+            i_ErrNum = FK07.FK07_SetTaniLst(m_Tani, cboEditor_Tani, strMsgTmp, , True)
             If i_ErrNum < RTN_OK Then Exit Sub
 
-            i_ErrNum = DenkuLookup.FK07_SetBikouLst(m_Bikou, cboEditor_Bikou, strMsgTmp, , True)
+            i_ErrNum = FK07.FK07_SetBikouLst(m_Bikou, cboEditor_Bikou, strMsgTmp, , True)
             If i_ErrNum < RTN_OK Then Exit Sub
 
             Me.m_KjnDate.Initialize()
             ' The basis date comes from the server clock, not the PC clock, as an eight-digit
             ' year-month-day string.
-            m_KjnDate.StartUpSysYmd = Format(CDate(MasterCommon.gcnnMain.GetSvrTime), "yyyyMMdd")
+            m_KjnDate.StartUpSysYmd = Format(CDate(FK01.gcnnMain.GetSvrTime), "yyyyMMdd")
             m_KjnDate.DefaultDenYmd = m_KjnDate.StartUpSysYmd
 
             Me.m_PreVal.Initialize()
             Me.m_GamenKyoka.Initialize()
 
             ' The code stays empty unless the INI setting selects the login office.
-            If MasterCommon.gunyKNSK_INIT_JIGYOU = CommonDefinitions2.genmKnskInitJigyou.LoginJigyou Then
-                Me.m_sKnskInitJigyouCd = MasterCommon.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                Me.m_sKnskInitJigyouCd = FK01.gstrInpJigyou
             End If
 
             ' This must follow the m_KjnDate setup because it numbers against the startup date.
-            i_ErrNum = MasterCommon.FK01_GetSaiban(False, "7", Me.m_KjnDate.StartUpSysYmd, _
+            i_ErrNum = FK01.FK01_GetSaiban(False, "7", Me.m_KjnDate.StartUpSysYmd, _
                                           Me.m_Saiban.SAIBANHOU, Me.m_Saiban.DATA_NO, Me.m_Saiban.DEN_NO, _
                                           strMsgTmp, Me.m_Saiban.MIN_NO, Me.m_Saiban.MAX_NO)
             If i_ErrNum <> RTN_OK Then Exit Sub
@@ -184,7 +184,7 @@ Partial Public Class InventoryEntryForm
             i_ErrNum = Me.SpdInitialize(strMsgTmp)
             If i_ErrNum <> RTN_OK Then Exit Sub
 
-            i_ErrNum = CommonUtility.Com05_IniGet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniVal)
+            i_ErrNum = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strIniVal)
             If i_ErrNum = RTN_OK AndAlso IsNumeric(strIniVal) Then
                 ' A window saved as minimized is restored with neither its state nor its stored
                 ' position. A maximized one keeps its designer size.
@@ -195,26 +195,26 @@ Partial Public Class InventoryEntryForm
                         Me.WindowState = FormWindowState.Maximized
 
                     Case Else
-                        i_ErrNum = CommonUtility.Com05_IniGet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniVal)
+                        i_ErrNum = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIniVal)
                         If i_ErrNum = RTN_OK AndAlso IsNumeric(strIniVal) Then
                             Me.Left = CInt(strIniVal)
                         End If
-                        i_ErrNum = CommonUtility.Com05_IniGet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniVal)
+                        i_ErrNum = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIniVal)
                         If i_ErrNum = RTN_OK AndAlso IsNumeric(strIniVal) Then
                             Me.Top = CInt(strIniVal)
                         End If
-                        i_ErrNum = CommonUtility.Com05_IniGet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniVal)
+                        i_ErrNum = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIniVal)
                         If i_ErrNum = RTN_OK AndAlso IsNumeric(strIniVal) Then
                             Me.Width = CInt(strIniVal)
                         End If
-                        i_ErrNum = CommonUtility.Com05_IniGet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniVal)
+                        i_ErrNum = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIniVal)
                         If i_ErrNum = RTN_OK AndAlso IsNumeric(strIniVal) Then
                             Me.Height = CInt(strIniVal)
                         End If
                 End Select
             End If
 
-            i_ErrNum = CommonUtility.Com05_IniGet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", strIniVal)
+            i_ErrNum = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", strIniVal)
             If i_ErrNum = RTN_OK AndAlso IsNumeric(strIniVal) Then
                 ' Any stored value other than 2 or 3 falls back to 1, so the field only ever holds
                 ' 1 to 3.
@@ -228,7 +228,7 @@ Partial Public Class InventoryEntryForm
                 End Select
             End If
 
-            i_ErrNum = MasterCommon.FK01_GetKengen(C_HINMST_PGID, MasterCommon.gstrInpMan, Me.m_nKyokaKbn_HinMst, strMsgTmp)
+            i_ErrNum = FK01.FK01_GetKengen(C_HINMST_PGID, FK01.gstrInpMan, Me.m_nKyokaKbn_HinMst, strMsgTmp)
             If i_ErrNum <> RTN_OK Then Exit Sub
             Me.m_Target.Initialize()
 
@@ -242,17 +242,17 @@ Partial Public Class InventoryEntryForm
             Me.lblSyuSoukoRm.Text = String.Empty
             '本当は資料選択の終了処理を呼ばないといけないが、ロード時のため不要。
 
-            If MasterCommon.gstrAddParam.Length = 4 AndAlso _
-                IsNumeric(MasterCommon.gstrAddParam(1)) AndAlso _
-                MasterCommon.gstrAddParam(2) = "即時修正" AndAlso _
-                IsNumeric(MasterCommon.gstrAddParam(3)) AndAlso _
+            If FK01.gstrAddParam.Length = 4 AndAlso _
+                IsNumeric(FK01.gstrAddParam(1)) AndAlso _
+                FK01.gstrAddParam(2) = "即時修正" AndAlso _
+                IsNumeric(FK01.gstrAddParam(3)) AndAlso _
                 (Me.m_Kengen.Edit = True Or Me.m_Kengen.Syokai = True) Then
                 ' Quick edit needs exactly four parameters: element 1 a numeric caller handle,
                 ' element 2 the literal shown, and element 3 numeric. Element 0 is not checked.
                 ' Quick edit takes priority over add even when add is allowed. Add is preferred
                 ' next, then edit, then delete.
-                Me.m_Yobidasimoto_Handle = CInt(MasterCommon.gstrAddParam(1))
-                Me.BeginQuickEditMode(CInt(MasterCommon.gstrAddParam(3)))
+                Me.m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                Me.BeginQuickEditMode(CInt(FK01.gstrAddParam(3)))
             ElseIf Me.m_Kengen.Add = True Then
                 Me.BeginAddMode()
             ElseIf Me.m_Kengen.Edit = True Or Me.m_Kengen.Syokai = True Then
@@ -314,14 +314,14 @@ Partial Public Class InventoryEntryForm
         ' A failure here is swallowed: the close is never blocked, but the saves after the failing
         ' step are skipped.
         Try
-            MasterCommon.FK01_WriteOpeLog("終了")
+            FK01.FK01_WriteOpeLog("終了")
             FK03Nsk.EndSansyo()         '資料選択終了
             ' CStr of the enum writes its numeric value, which the load reads back with CInt.
-            CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-            CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
-            CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-            CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-            CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
 
             If m_saveSpdWidth Then
                 Dim sbdIniString As String = ""
@@ -330,15 +330,15 @@ Partial Public Class InventoryEntryForm
                     ' "50,80,120,".
                     sbdIniString &= Me.MainSpread.ActiveSheet.Columns(c).Width & ","
                 Next
-                CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "spdWidth", sbdIniString)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", sbdIniString)
             End If
 
-            CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", CStr(m_nInitSyoriKbnIdx))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "InitSyoriKbnIdx", CStr(m_nInitSyoriKbnIdx))
 
             ' Zero means the screen was not opened in quick-edit mode, so no caller is brought
             ' back to the front.
             If Me.m_Yobidasimoto_Handle <> 0 Then
-                MasterCommon.FK01_FncToTopGamenEx(New IntPtr(Me.m_Yobidasimoto_Handle), "")
+                FK01.FK01_FncToTopGamenEx(New IntPtr(Me.m_Yobidasimoto_Handle), "")
             End If
 
         Catch ex As Exception

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.CellType
 
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
     Private Function ReadSpdToList(ByRef PO_ErrMsg As String) As Integer
@@ -107,7 +107,7 @@ Partial Public Class InventoryEntryForm
 
                     ' When the setting is off, IRI_SUR and CASE_SUR keep their loaded or
                     ' initialized values.
-                    If MasterCommon.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                         objNskBd.IRI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, intL + .Fld(11).Dan, .Fld(11).Retu)
 
                         objNskBd.CASE_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, intL + .Fld(12).Dan, .Fld(12).Retu)
@@ -138,7 +138,7 @@ Partial Public Class InventoryEntryForm
                         End If
 
                         '単価(数量)少未満端数処理
-                        objNskBd.TANKA = CommonRounding.COM07_RoundDecimal(objNskBd.TANKA, gKetaTANKA_SYOSU_CALC, m_MeisaiInput_Hin.KNG_HSU_FL, False)
+                        objNskBd.TANKA = Com07.COM07_RoundDecimal(objNskBd.TANKA, gKetaTANKA_SYOSU_CALC, m_MeisaiInput_Hin.KNG_HSU_FL, False)
                     Else
                         '総量単価を算出
                         If objNskBd.JUR = 0 Then
@@ -148,7 +148,7 @@ Partial Public Class InventoryEntryForm
                         End If
 
                         '単価(総量)少未満端数処理
-                        objNskBd.TANKA_JUR = CommonRounding.COM07_RoundDecimal(objNskBd.TANKA_JUR, gKetaTANKA_SYOSU_CALC, m_MeisaiInput_Hin.KNG_HSU_FL, False)
+                        objNskBd.TANKA_JUR = Com07.COM07_RoundDecimal(objNskBd.TANKA_JUR, gKetaTANKA_SYOSU_CALC, m_MeisaiInput_Hin.KNG_HSU_FL, False)
                     End If
 
                     objNskBd.BIKOU = SpdComm.GetCellValue_String(spd1_Main, intL + .Fld(19).Dan, .Fld(19).Retu)
@@ -185,7 +185,7 @@ Partial Public Class InventoryEntryForm
                     objNskBd.ZEIOFF = objNskBd.KIN
                     objNskBd.ZEI = 0
                     objNskBd.TANI_JUR = objNskBd.Hin_TANI_JUR
-                    objNskBd.INPMAN = MasterCommon.gstrInpMan
+                    objNskBd.INPMAN = FK01.gstrInpMan
                     objNskBd.CNTER = -1
 
                     '更新指示設定

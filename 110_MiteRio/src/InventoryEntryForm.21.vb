@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "メンバー宣言 エラーチェック関連"
     '--------------------------------------------------------------------------------
@@ -63,14 +63,14 @@ Partial Public Class InventoryEntryForm
             PO_ErrMsg = ""              'エラーの場合のエラーメッセージ
 
             '入力範囲項目値取得
-            MasterCommon.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             'チェック用 配列再作成
             ReDim m_ZaikoChecked(0)
             ReDim m_ZaikoChecked_Lot(0)
 
             'エラーチェック
-            If (m_Mode = MyMode.AddEntry) AndAlso (m_Saiban.SAIBANHOU = CommonDefinitions2.genmSaibanHou.Nyuryoku) Then
+            If (m_Mode = MyMode.AddEntry) AndAlso (m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku) Then
 
                 '採番法が入力方式の場合 重複チェック
                 If txtDenNo.Text = "" Then
@@ -123,15 +123,15 @@ Partial Public Class InventoryEntryForm
                 '伝票日付（出庫日付・入庫日付）
                 '*****************************
                 '･変更前の入力可能年月日自以前のデータは更新不可
-                If Trim(MasterCommon.gunyINP_MIN_YMD) <> "" AndAlso MasterCommon.gunyINP_MIN_YMD > m_NskOld.DEN_YMD Then
+                If Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso FK01.gunyINP_MIN_YMD > m_NskOld.DEN_YMD Then
                     PO_FocusCtl = txtDenYmd
-                    PO_ErrMsg = "変更前データの" & "伝票日付" & "が入力可能年月日自(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
+                    PO_ErrMsg = "変更前データの" & "伝票日付" & "が入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
                     Return -255   'エラーあり
                 End If
                 '･変更前の入力可能年月日至以降のデータは更新不可
-                If Trim(MasterCommon.gunyINP_MAX_YMD) <> "" AndAlso m_NskOld.DEN_YMD > MasterCommon.gunyINP_MAX_YMD Then
+                If Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso m_NskOld.DEN_YMD > FK01.gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtDenYmd
-                    PO_ErrMsg = "変更前データの" & "伝票日付" & "が入力可能年月日至(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
+                    PO_ErrMsg = "変更前データの" & "伝票日付" & "が入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
                     Return -255   'エラーあり
                 End If
             End If
@@ -145,15 +145,15 @@ Partial Public Class InventoryEntryForm
             End If
             '日付範囲チェック
             '自年月日<=伝票日付
-            If Trim(MasterCommon.gunyINP_MIN_YMD) <> "" AndAlso MasterCommon.gunyINP_MIN_YMD > txtDenYmd.Text Then
+            If Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso FK01.gunyINP_MIN_YMD > txtDenYmd.Text Then
                 PO_FocusCtl = txtDenYmd
-                PO_ErrMsg = "伝票日付には、" & "入力可能年月日自(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                PO_ErrMsg = "伝票日付には、" & "入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                 Exit Function
             End If
             '至年月日>=伝票日付
-            If Trim(MasterCommon.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd.Text > MasterCommon.gunyINP_MAX_YMD Then
+            If Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd.Text > FK01.gunyINP_MAX_YMD Then
                 PO_FocusCtl = txtDenYmd
-                PO_ErrMsg = "伝票日付には、" & "入力可能年月日至(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                PO_ErrMsg = "伝票日付には、" & "入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                 Exit Function
             End If
             ' Index 3 needs both dates: it is not 1, so the out date is required here, and it is
@@ -168,15 +168,15 @@ Partial Public Class InventoryEntryForm
 
                 '日付範囲チェック
                 '自年月日<=出庫日付
-                If Trim(MasterCommon.gunyINP_MIN_YMD) <> "" AndAlso MasterCommon.gunyINP_MIN_YMD > txtOutYmd.Text Then
+                If Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso FK01.gunyINP_MIN_YMD > txtOutYmd.Text Then
                     PO_FocusCtl = txtOutYmd
-                    PO_ErrMsg = "出庫日には、" & "入力可能年月日自(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "出庫日には、" & "入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Function
                 End If
                 '至年月日>=出庫日付
-                If Trim(MasterCommon.gunyINP_MAX_YMD) <> "" AndAlso txtOutYmd.Text > MasterCommon.gunyINP_MAX_YMD Then
+                If Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso txtOutYmd.Text > FK01.gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtOutYmd
-                    PO_ErrMsg = "出庫日には、" & "入力可能年月日至(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "出庫日には、" & "入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Function
                 End If
             End If
@@ -191,15 +191,15 @@ Partial Public Class InventoryEntryForm
                 End If
                 '日付範囲チェック
                 '自年月日<=入庫日付
-                If Trim(MasterCommon.gunyINP_MIN_YMD) <> "" AndAlso MasterCommon.gunyINP_MIN_YMD > txtInYmd.Text Then
+                If Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso FK01.gunyINP_MIN_YMD > txtInYmd.Text Then
                     PO_FocusCtl = txtInYmd
-                    PO_ErrMsg = "入庫日には、" & "入力可能年月日自(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "入庫日には、" & "入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Function
                 End If
                 '至年月日>=入庫日付
-                If Trim(MasterCommon.gunyINP_MAX_YMD) <> "" AndAlso txtInYmd.Text > MasterCommon.gunyINP_MAX_YMD Then
+                If Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso txtInYmd.Text > FK01.gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtInYmd
-                    PO_ErrMsg = "入庫日には、" & "入力可能年月日至(" & DateFormatter.ToYMDFormat(MasterCommon.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "入庫日には、" & "入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Function
                 End If
             End If
@@ -244,7 +244,7 @@ Partial Public Class InventoryEntryForm
                     '何もしない
                 Else
                     ' A negative index skips all the sign checks for this line.
-                    lngDenkuIdx = DenkuLookup.FK07_GetDenkuIdx(m_Denku, m_NskNew.Bd(i).DENKU_CD)
+                    lngDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, m_NskNew.Bd(i).DENKU_CD)
                     ' Sign checks only look at cells the spread leaves editable, so a locked value
                     ' is never flagged.
                     blnJuryoEditable = SpdComm.GetCellState_Editable(spd1_Main, lngRow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu)
@@ -277,7 +277,7 @@ Partial Public Class InventoryEntryForm
                     Select Case m_NskNew.Bd(i).DENKU_CD.Trim
                         Case "710", "711", "712"
                             ' Only lot-managed items on 710, 711 or 712 lines need a lot number.
-                            If m_NskNew.Bd(i).Hin_LOT_FL = CommonDefinitions2.genmLotFl.Lot Then
+                            If m_NskNew.Bd(i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                 If m_NskNew.Bd(i).LOT_NO.Trim = "" Then
                                     'LOT='0'以外の場合必須チェック
                                     PO_ErrRow = lngRow + m_SpdInfo.Fld(7).Dan
@@ -330,7 +330,7 @@ Partial Public Class InventoryEntryForm
                     '品名コードが入力されている場合
                     If Trim(m_NskNew.Bd(i).HIN_CD) <> "" AndAlso Trim(m_NskNew.Bd(i).DENKU_CD) <> "713" Then
                         '在庫処理区分チェック
-                        If m_NskNew.Bd(i).Hin_ZAIKO_YOUHI <> CommonDefinitions2.StockControlFlag.Need Then
+                        If m_NskNew.Bd(i).Hin_ZAIKO_YOUHI <> FKDef.StockControlFlag.Need Then
                             PO_ErrRow = lngRow + m_SpdInfo.Fld(2).Dan
                             PO_ErrCol = m_SpdInfo.Fld(2).Retu
                             PO_ErrMsg = "この商品は在庫管理不要の商品です。"
@@ -339,21 +339,21 @@ Partial Public Class InventoryEntryForm
                         ' 0 turns the stock checks off. With the Warning setting, results 100 and
                         ' 200 can be overridden; with any other nonzero setting they stop
                         ' validation.
-                        If MasterCommon.gunyCHECK_ZAIKO <> 0 Then
+                        If FK01.gunyCHECK_ZAIKO <> 0 Then
 
                             '入出庫倉庫が入力されている場合(継続行以外)
                             If Trim(m_NyuSouko.SOUKO_CD) <> "" Or (cboSyoriKbn.SelectedIndex = 4 AndAlso m_NskNew.Bd(i).DENKU_CD = "711") Then
 
                                 '処理区分が倉庫間移動でない場合
                                 If cboSyoriKbn.SelectedIndex <> 4 Then
-                                    If m_NskNew.Bd(i).Hin_LOT_FL = CommonDefinitions2.genmLotFl.Lot Then
+                                    If m_NskNew.Bd(i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                         lngRtn = ZaikoCheckLot(m_NyuSouko.SOUKO_CD, m_NyuSouko.SOUKO_RM, m_NskNew.Bd(i).HIN_CD, m_NskNew.Bd(i).LOT_RENBAN, PO_ErrMsg, 0)
                                     Else
                                         lngRtn = ZaikoCheck(m_NyuSouko.SOUKO_CD, m_NyuSouko.SOUKO_RM, m_NskNew.Bd(i).HIN_CD, PO_ErrMsg, 0)
                                     End If
                                 Else
                                     '倉庫間移動だった場合
-                                    If m_NskNew.Bd(i).Hin_LOT_FL = CommonDefinitions2.genmLotFl.Lot Then
+                                    If m_NskNew.Bd(i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                         lngRtn = ZaikoCheckLot(m_NskNew.Bd(i).SOUKO_CD, m_NskNew.Bd(i).SOUKO_RM, m_NskNew.Bd(i).HIN_CD, m_NskNew.Bd(i).LOT_RENBAN, PO_ErrMsg, 0)
                                     Else
                                         lngRtn = ZaikoCheck(m_NskNew.Bd(i).SOUKO_CD, m_NskNew.Bd(i).SOUKO_RM, m_NskNew.Bd(i).HIN_CD, PO_ErrMsg, 0)
@@ -364,7 +364,7 @@ Partial Public Class InventoryEntryForm
                                 Select Case lngRtn
                                     Case 0   '正常
                                     Case 100, 200
-                                        If MasterCommon.gunyCHECK_ZAIKO = CommonDefinitions2.genmCheck3Type.Warning Then
+                                        If FK01.gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                             PO_ErrRow = lngRow + m_SpdInfo.Fld(2).Dan
                                             PO_ErrCol = m_SpdInfo.Fld(2).Retu
                                             Me.Enabled = True
@@ -404,14 +404,14 @@ Partial Public Class InventoryEntryForm
 
                                 '処理区分が倉庫間移動でない場合
                                 If cboSyoriKbn.SelectedIndex <> 4 Then
-                                    If m_NskNew.Bd(i).Hin_LOT_FL = CommonDefinitions2.genmLotFl.Lot Then
+                                    If m_NskNew.Bd(i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                         lngRtn = ZaikoCheckLot(m_SyuSouko.SOUKO_CD, m_SyuSouko.SOUKO_RM, m_NskNew.Bd(i).HIN_CD, m_NskNew.Bd(i).LOT_RENBAN, PO_ErrMsg, 1)
                                     Else
                                         lngRtn = ZaikoCheck(m_SyuSouko.SOUKO_CD, m_SyuSouko.SOUKO_RM, m_NskNew.Bd(i).HIN_CD, PO_ErrMsg, 1)
                                     End If
                                 Else
                                     '倉庫間移動だった場合
-                                    If m_NskNew.Bd(i).Hin_LOT_FL = CommonDefinitions2.genmLotFl.Lot Then
+                                    If m_NskNew.Bd(i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                         lngRtn = ZaikoCheckLot(m_NskNew.Bd(i).SOUKO_CD, m_NskNew.Bd(i).SOUKO_RM, m_NskNew.Bd(i).HIN_CD, m_NskNew.Bd(i).LOT_RENBAN, PO_ErrMsg, 1)
                                     Else
                                         lngRtn = ZaikoCheck(m_NskNew.Bd(i).SOUKO_CD, m_NskNew.Bd(i).SOUKO_RM, m_NskNew.Bd(i).HIN_CD, PO_ErrMsg, 1)
@@ -420,7 +420,7 @@ Partial Public Class InventoryEntryForm
                                 Select Case lngRtn
                                     Case 0   '正常
                                     Case 100, 200
-                                        If MasterCommon.gunyCHECK_ZAIKO = CommonDefinitions2.genmCheck3Type.Warning Then
+                                        If FK01.gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                             PO_ErrRow = lngRow + m_SpdInfo.Fld(2).Dan
                                             PO_ErrCol = m_SpdInfo.Fld(2).Retu
 

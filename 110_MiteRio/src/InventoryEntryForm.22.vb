@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "RRM POINT"
 
@@ -62,10 +62,10 @@ Partial Public Class InventoryEntryForm
             Me.Enabled = False
 
             '起動するEXEのフルパスファイル名
-            Call CommonUtility.Com05_PathBuild(MasterCommon.gstrExeDirNm, PI_MstExeName, MstFullPathFileName)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, PI_MstExeName, MstFullPathFileName)
 
             '起動時パラメータセット
-            MstKickParam = MasterCommon.gstrKaiCd & " " & MasterCommon.gstrInpMan & " " & MasterCommon.gstrTanmatu & " " & MasterCommon.gstrTanmatuName & " " & CStr(0) & " " & PI_Cd.Trim()
+            MstKickParam = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " " & CStr(0) & " " & PI_Cd.Trim()
 
             '========================================================================================
             '別プロセスで起動される画面が、何らかの理由ですでに起動され表示されている場合、
@@ -78,7 +78,7 @@ Partial Public Class InventoryEntryForm
 
             '自分を最前面にする
             MstPg_Handle = Me.Handle
-            If MasterCommon.FK01_FncToTopGamen(MstPg_Handle, strErrMsg) < 0 Then
+            If FK01.FK01_FncToTopGamen(MstPg_Handle, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
@@ -86,7 +86,7 @@ Partial Public Class InventoryEntryForm
             ' 起動、終了チェック
             '----------------------------------------------------------------------
             '起動、終了チェック関数　入力値OK時
-            rtn = MasterCommon.FK01_FncEntry_PGID(PI_MstPgId, strEntryPgId, strErrMsgBASE, strErrMsg, False)
+            rtn = FK01.FK01_FncEntry_PGID(PI_MstPgId, strEntryPgId, strErrMsgBASE, strErrMsg, False)
 
             Select Case rtn
 
@@ -140,7 +140,7 @@ Partial Public Class InventoryEntryForm
 
                 '再度画面有効
                 MstPg_Handle = Me.Handle                '自分自身のフォーカスぬけ防止関数をコール（自画面のHandleをセット）
-                Call MasterCommon.FK01_FncToTopGamen(MstPg_Handle, "")
+                Call FK01.FK01_FncToTopGamen(MstPg_Handle, "")
 
                 Me.Enabled = True
 
@@ -153,7 +153,7 @@ Partial Public Class InventoryEntryForm
                 If bgKickStarted AndAlso
                     Not mstStarted Then
                     '排他キー解除
-                    rtn = MasterCommon.FK01_FncClear_PGID(PI_MstPgId, strErrMsg)
+                    rtn = FK01.FK01_FncClear_PGID(PI_MstPgId, strErrMsg)
                     If rtn <> 0 Then
                         MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
@@ -261,7 +261,7 @@ Partial Public Class InventoryEntryForm
         'PO_ErrMsg  ：　呼出もとへ返却するエラーメッセージ
 
         Dim retData As Integer = -255       '関数戻り値
-        Dim errNO As CommonDefinitions.Com01Err   '関数戻り値
+        Dim errNO As Com01Def.Com01Err   '関数戻り値
         Dim strSql As String                'SQL文格納用
         Dim ds As DataSet = Nothing         'レコード受け取り
 
@@ -287,14 +287,14 @@ Partial Public Class InventoryEntryForm
             strSql = strSql & " HWND <> 0 AND "             '無効行値スキップ
             ' Single quotes are doubled so each value stays inside its SQL string literal.
             strSql = strSql & " PG_ID = " & "'" & Replace(PI_PgId, "'", "''") & "' AND "                  '=PI_PgId
-            strSql = strSql & " TANID = " & "'" & Replace(MasterCommon.gstrTanmatu, "'", "''") & "' AND "          '自端末固定
-            strSql = strSql & " KAISYA_CD = " & "'" & Replace(MasterCommon.gstrKaiCd, "'", "''") & "' "      '自会社固定
+            strSql = strSql & " TANID = " & "'" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "          '自端末固定
+            strSql = strSql & " KAISYA_CD = " & "'" & Replace(FK01.gstrKaiCd, "'", "''") & "' "      '自会社固定
 
             '別PG起動テーブルよりハンドルを取得
             ds = New DataSet
-            errNO = MasterCommon.gcnnMain.ExecuteAdapter(strSql, ds, "")
+            errNO = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
             If errNO <> 0 Then
-                If errNO = CommonDefinitions.Com01Err.Inv Then
+                If errNO = Com01Def.Com01Err.Inv Then
                     retData = 15
                 Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
@@ -332,7 +332,7 @@ Partial Public Class InventoryEntryForm
         Dim menuItem As ToolStripMenuItem
         Dim strErrMsg As String = ""
         Try
-            MasterCommon.FK01_SetTitleMenu(Me.titleMenu)
+            FK01.FK01_SetTitleMenu(Me.titleMenu)
 
             menu = New ToolStripMenuItem
             menu.Text = "前伝票(&J)"
@@ -408,7 +408,7 @@ Partial Public Class InventoryEntryForm
 
                 '別プログラムを開く
                 Me.Cursor = Cursors.WaitCursor
-                MasterCommon.FK01_OpenPg(CStr(menu.Tag))
+                FK01.FK01_OpenPg(CStr(menu.Tag))
                 ' Blocks the UI thread for one second while the wait cursor is shown.
                 System.Threading.Thread.Sleep(1000)
                 Me.Cursor = Cursors.Default
@@ -544,13 +544,13 @@ Partial Public Class InventoryEntryForm
                     ' This uses the same switch ReadUnyo_Settei uses to read display settings:
                     ' per user when Ari, otherwise under the shared key "9999". Change both
                     ' together.
-                    If MasterCommon.gunyHYOJI_SETTEI_TANTO = CommonDefinitions2.genmKyokaKbn.Ari Then
+                    If FK01.gunyHYOJI_SETTEI_TANTO = FKDef.genmKyokaKbn.Ari Then
 
-                        Call MasterCommon.FK01_WriteUnyoInfo("D41", MasterCommon.gstrInpMan, setKey, If(value, "1", "0"), "", True, True, "", "", "", "")
+                        Call FK01.FK01_WriteUnyoInfo("D41", FK01.gstrInpMan, setKey, If(value, "1", "0"), "", True, True, "", "", "", "")
 
                     Else
 
-                        Call MasterCommon.FK01_WriteUnyoInfo("D41", "9999", setKey, If(value, "1", "0"), "", True, True, "", "", "", "")
+                        Call FK01.FK01_WriteUnyoInfo("D41", "9999", setKey, If(value, "1", "0"), "", True, True, "", "", "", "")
 
                     End If
 
@@ -582,7 +582,7 @@ Partial Public Class InventoryEntryForm
                     Dim setKey As String = .Kinou_ItemName(iCnt)
 
                     ' Function settings are always saved per user, unlike display settings.
-                    Call MasterCommon.FK01_WriteUnyoInfo("D41", MasterCommon.gstrInpMan, setKey, If(value, "1", "0"), "", True, True, "", "", "", "")
+                    Call FK01.FK01_WriteUnyoInfo("D41", FK01.gstrInpMan, setKey, If(value, "1", "0"), "", True, True, "", "", "", "")
                 Next
 
             End With
@@ -611,7 +611,7 @@ Partial Public Class InventoryEntryForm
             Me.Font = New Font(fnt.Name, PI_fontSize)
 
             ' Saved per user and read back with CSng in ReadUnyo_Settei.
-            Call MasterCommon.FK01_WriteUnyoInfo("D41", MasterCommon.gstrInpMan, "FormFontSize", CStr(Me.Font.Size), "", True, True, "", "", "", "")
+            Call FK01.FK01_WriteUnyoInfo("D41", FK01.gstrInpMan, "FormFontSize", CStr(Me.Font.Size), "", True, True, "", "", "", "")
 
 
         Catch ex As Exception
@@ -637,7 +637,7 @@ Partial Public Class InventoryEntryForm
                             "一旦伝票入力画面を終了して開きなおしてください", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             m_saveSpdWidth = False
-            Call CommonUtility.Com05_IniSet(MasterCommon.gstrMyPgIniFullPath, Me.Name, "spdWidth", "")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", "")
 
 
         Catch ex As Exception
@@ -654,17 +654,17 @@ Partial Public Class InventoryEntryForm
 #Region "各PG用運用情報の読込"
     Private Sub ReadUnyo_Settei()
         Dim strErrMsg As String = ""
-        Dim unyoInfo As New List(Of MasterCommon.gtypUnyoInfo)
+        Dim unyoInfo As New List(Of FK01.gtypUnyoInfo)
         Dim value As Boolean
 
         Try
             With g_Settei
                 ' Must match the switch in ChangeFromSettei_Hyoji, or settings are read from a
                 ' different owner than they were written to.
-                If MasterCommon.gunyHYOJI_SETTEI_TANTO = CommonDefinitions2.genmKyokaKbn.Ari Then
-                    Call MasterCommon.FK01_GetUnyoInfo("D41", MasterCommon.gstrInpMan, "", unyoInfo, strErrMsg, "")
+                If FK01.gunyHYOJI_SETTEI_TANTO = FKDef.genmKyokaKbn.Ari Then
+                    Call FK01.FK01_GetUnyoInfo("D41", FK01.gstrInpMan, "", unyoInfo, strErrMsg, "")
                 Else
-                    Call MasterCommon.FK01_GetUnyoInfo("D41", "9999", "", unyoInfo, strErrMsg, "")
+                    Call FK01.FK01_GetUnyoInfo("D41", "9999", "", unyoInfo, strErrMsg, "")
                 End If
 
 
@@ -686,7 +686,7 @@ Partial Public Class InventoryEntryForm
 
                 ' Font size and function settings are always read per user, whatever the
                 ' switch.
-                Call MasterCommon.FK01_GetUnyoInfo("D41", MasterCommon.gstrInpMan, "", unyoInfo, strErrMsg, "")
+                Call FK01.FK01_GetUnyoInfo("D41", FK01.gstrInpMan, "", unyoInfo, strErrMsg, "")
 
 
                 For i As Integer = 0 To unyoInfo.Count - 1

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "画面固有部品"
 #Region "定数定義"
@@ -278,18 +278,18 @@ Partial Public Class InventoryEntryForm
                 sbSQL.AppendLine("D41_NYUSYU_HD ")
                 sbSQL.AppendLine("WHERE ")
                 sbSQL.AppendLine("DEN_NO < '" & CurDenNo.Replace("'", "''") & "' AND ")
-                sbSQL.AppendLine("KAISYA_CD = '" & MasterCommon.gstrKaiCd & "' ")
+                sbSQL.AppendLine("KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 sbSQL.AppendLine("ORDER BY ")
                 sbSQL.AppendLine("DEN_NO DESC ")
 
                 dstTmp = New DataSet
-                Select Case MasterCommon.gcnnMain.ExecuteAdapter(sbSQL.ToString, dstTmp, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                Select Case FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, dstTmp, "")
+                    Case Com01Def.Com01Err.Ok
                         ' Only the first row is read. The descending order above makes it the
                         ' nearest lower number. Inv is the no-row case and ends the move before
                         ' any confirmation, so nothing on screen changes.
                         NextDenNo = CType(dstTmp.Tables(0).Rows(0)("DEN_NO"), String)
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         MsgText = "一番前の伝票です。"
                         Exit Try
                     Case Else
@@ -307,15 +307,15 @@ Partial Public Class InventoryEntryForm
                 sbSQL.AppendLine("D41_NYUSYU_HD ")
                 sbSQL.AppendLine("WHERE ")
                 sbSQL.AppendLine("DEN_NO > '" & CurDenNo.Replace("'", "''") & "' AND ")
-                sbSQL.AppendLine("KAISYA_CD = '" & MasterCommon.gstrKaiCd & "' ")
+                sbSQL.AppendLine("KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 sbSQL.AppendLine("ORDER BY ")
                 sbSQL.AppendLine("DEN_NO ASC ")
 
                 dstTmp = New DataSet
-                Select Case MasterCommon.gcnnMain.ExecuteAdapter(sbSQL.ToString, dstTmp, "")
-                    Case CommonDefinitions.Com01Err.Ok
+                Select Case FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, dstTmp, "")
+                    Case Com01Def.Com01Err.Ok
                         NextDenNo = CType(dstTmp.Tables(0).Rows(0)("DEN_NO"), String)
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         MsgText = "一番後の伝票です。"
                         Exit Try
                     Case Else

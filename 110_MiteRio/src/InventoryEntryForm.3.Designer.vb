@@ -1,5 +1,5 @@
 Partial Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents cboEditor_Denku As Ctl_GcColorCombo
     Friend WithEvents txtEditorYmd As Ctl_GcColorDate

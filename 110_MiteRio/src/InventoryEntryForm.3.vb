@@ -8,7 +8,7 @@ Imports MiteRio.FK03Nsk
 Imports MiteRio.StockMovementClass
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "イベント"
 
@@ -57,7 +57,7 @@ Partial Public Class InventoryEntryForm
                 '参照画面からスタート
                 Dim ret As Integer = ShowSansyo(Me, Denpyos, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
                 ' Brings this screen back to the top after the lookup window closes.
-                MasterCommon.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 ' A non-zero result means nothing was chosen. Denpyos(0) is read only when the
                 ' result is 0.
@@ -118,7 +118,7 @@ Partial Public Class InventoryEntryForm
         '未入力ならば参照画面からスタート
         If Trim(txtDenNo.Text) = "" Then
             iRtn = ShowSansyo(Me, Denpyos, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
-            MasterCommon.FK01_FncToTopGamen(Me.Handle, "")
+            FK01.FK01_FncToTopGamen(Me.Handle, "")
             If iRtn = 0 Then
                 With Denpyos(0)
                     txtDenNo.Text = .DEN_NO
@@ -273,8 +273,8 @@ Partial Public Class InventoryEntryForm
                 If cboSyoriKbn.SelectedIndex <> 2 AndAlso cboSyoriKbn.SelectedIndex <> 3 Then Exit Sub
                 e.Handled = True
 
-                If MasterLookup.FK02_Search_Souko(txtSyuSoukoCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) <> 0 Then Exit Sub
-                Call SetSoukoStruct(MasterLookup.gusrFK02_Souko, m_SyuSouko)
+                If FK02.FK02_Search_Souko(txtSyuSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) <> 0 Then Exit Sub
+                Call SetSoukoStruct(FK02.gusrFK02_Souko, m_SyuSouko)
                 With m_SyuSouko
                     txtSyuSoukoCd.Text = .SOUKO_CD
                     txtSyuSoukoCd.Modified = False
@@ -303,8 +303,8 @@ Partial Public Class InventoryEntryForm
                     ' Handled is set before the lookup, so a cancelled lookup leaves focus in this
                     ' field instead of moving on.
                     e.Handled = True
-                    If MasterLookup.FK02_Search_Souko(txtSyuSoukoCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) = 0 Then
-                        Call SetSoukoStruct(MasterLookup.gusrFK02_Souko, m_SyuSouko)
+                    If FK02.FK02_Search_Souko(txtSyuSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) = 0 Then
+                        Call SetSoukoStruct(FK02.gusrFK02_Souko, m_SyuSouko)
                         With m_SyuSouko
                             txtSyuSoukoCd.Text = .SOUKO_CD
                             txtSyuSoukoCd.Modified = False
@@ -336,8 +336,8 @@ Partial Public Class InventoryEntryForm
         If txtSyuSoukoCd.Text <> "" Then
             ' Typed codes are checked with False and an empty code in place of
             ' m_sKnskInitJigyouCd, unlike the F4 lookup.
-            If MasterLookup.FK02_Search_Souko(txtSyuSoukoCd.Text, False, MasterLookup.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
-                Call SetSoukoStruct(MasterLookup.gusrFK02_Souko, m_SyuSouko)
+            If FK02.FK02_Search_Souko(txtSyuSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
+                Call SetSoukoStruct(FK02.gusrFK02_Souko, m_SyuSouko)
                 With m_SyuSouko
                     txtSyuSoukoCd.Text = .SOUKO_CD
                     lblSyuSoukoRm.Text = .SOUKO_RM
@@ -370,8 +370,8 @@ Partial Public Class InventoryEntryForm
                 If cboSyoriKbn.SelectedIndex <> 1 AndAlso cboSyoriKbn.SelectedIndex <> 3 Then Exit Sub
                 e.Handled = True
 
-                If MasterLookup.FK02_Search_Souko(txtNyuSoukoCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) <> 0 Then Exit Sub
-                Call SetSoukoStruct(MasterLookup.gusrFK02_Souko, m_NyuSouko)
+                If FK02.FK02_Search_Souko(txtNyuSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) <> 0 Then Exit Sub
+                Call SetSoukoStruct(FK02.gusrFK02_Souko, m_NyuSouko)
                 With m_NyuSouko
                     txtNyuSoukoCd.Text = .SOUKO_CD
                     txtNyuSoukoCd.Modified = False
@@ -397,8 +397,8 @@ Partial Public Class InventoryEntryForm
                 '未入力ならば参照画面からスタート
                 If Trim(txtNyuSoukoCd.Text) = "" Then
                     e.Handled = True
-                    If MasterLookup.FK02_Search_Souko(txtNyuSoukoCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) = 0 Then
-                        Call SetSoukoStruct(MasterLookup.gusrFK02_Souko, m_NyuSouko)
+                    If FK02.FK02_Search_Souko(txtNyuSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) = 0 Then
+                        Call SetSoukoStruct(FK02.gusrFK02_Souko, m_NyuSouko)
                         With m_NyuSouko
                             txtNyuSoukoCd.Text = .SOUKO_CD
                             txtNyuSoukoCd.Modified = False
@@ -428,8 +428,8 @@ Partial Public Class InventoryEntryForm
         If txtNyuSoukoCd.Modified = False Then Exit Sub
 
         If txtNyuSoukoCd.Text <> "" Then
-            If MasterLookup.FK02_Search_Souko(txtNyuSoukoCd.Text, False, MasterLookup.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
-                Call SetSoukoStruct(MasterLookup.gusrFK02_Souko, m_NyuSouko)
+            If FK02.FK02_Search_Souko(txtNyuSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
+                Call SetSoukoStruct(FK02.gusrFK02_Souko, m_NyuSouko)
                 With m_NyuSouko
                     txtNyuSoukoCd.Text = .SOUKO_CD
                     lblNyuSoukoRm.Text = .SOUKO_RM
@@ -543,8 +543,8 @@ Partial Public Class InventoryEntryForm
                 '参照
                 e.Handled = True
 
-                If MasterLookup.FK02_Search_Souko(txtIdoSoukoCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) <> 0 Then Exit Sub
-                With MasterLookup.gusrFK02_Souko
+                If FK02.FK02_Search_Souko(txtIdoSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, Me.m_sKnskInitJigyouCd, -1) <> 0 Then Exit Sub
+                With FK02.gusrFK02_Souko
                     ' Only the text and label are set from the lookup. Unlike the other warehouse
                     ' fields, no typSouko is stored, and both values are trimmed.
                     txtIdoSoukoCd.Text = .SOUKO_CD.Trim
@@ -572,8 +572,8 @@ Partial Public Class InventoryEntryForm
         If txtIdoSoukoCd.Modified = False Then Exit Sub
 
         If txtIdoSoukoCd.Text <> "" Then
-            If MasterLookup.FK02_Search_Souko(txtIdoSoukoCd.Text, False, MasterLookup.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
-                With MasterLookup.gusrFK02_Souko
+            If FK02.FK02_Search_Souko(txtIdoSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
+                With FK02.gusrFK02_Souko
                     txtIdoSoukoCd.Text = .SOUKO_CD.Trim
                     lblIdoSoukoRm.Text = .SOUKO_RM.Trim
                 End With
@@ -599,11 +599,11 @@ Partial Public Class InventoryEntryForm
                 If txtTanCd.ReadOnly Then Exit Sub
                 e.Handled = True
 
-                If MasterLookup.FK02_Search_Tanto(txtTanCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then Exit Sub
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then Exit Sub
                 ' The update button is enabled only when the lookup returns a code other than the
                 ' one shown.
-                If txtTanCd.Text <> MasterLookup.gusrFK02_Tanto.TAN_CD Then Call ChangeKosinBtnStateToCanUse()
-                m_Tanto = MasterLookup.gusrFK02_Tanto
+                If txtTanCd.Text <> FK02.gusrFK02_Tanto.TAN_CD Then Call ChangeKosinBtnStateToCanUse()
+                m_Tanto = FK02.gusrFK02_Tanto
                 With m_Tanto
                     txtTanCd.Text = .TAN_CD
                     txtTanCd.Modified = False
@@ -629,8 +629,8 @@ Partial Public Class InventoryEntryForm
         If txtTanCd.Text <> "" Then
             ' Typed codes are checked with an empty value in place of m_sKnskInitJigyouCd, unlike
             ' the F4 lookup.
-            If MasterLookup.FK02_Search_Tanto(txtTanCd.Text, False, MasterLookup.FK02Siyokbn.SiyoOn, "", "") = 0 Then
-                m_Tanto = MasterLookup.gusrFK02_Tanto
+            If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "") = 0 Then
+                m_Tanto = FK02.gusrFK02_Tanto
                 With m_Tanto
                     txtTanCd.Text = .TAN_CD
                     lblTanRm.Text = .TAN_RM
@@ -663,11 +663,11 @@ Partial Public Class InventoryEntryForm
                 If txtTekiCd.ReadOnly Then Exit Sub
                 e.Handled = True
 
-                If MasterLookup.FK02_Search_Tekiyou(txtTekiCd.Text, True) <> 0 Then Exit Sub
+                If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, True) <> 0 Then Exit Sub
                 ' As with the person in charge, the update button is enabled only if the code
                 ' actually changes.
-                If txtTekiCd.Text <> MasterLookup.gusrFK02_Tekiyou.TEKI_CD Then Call ChangeKosinBtnStateToCanUse()
-                With MasterLookup.gusrFK02_Tekiyou
+                If txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then Call ChangeKosinBtnStateToCanUse()
+                With FK02.gusrFK02_Tekiyou
                     txtTekiCd.Text = .TEKI_CD
                     txtTekiCd.Modified = False
                     txtTekiNm1.Text = .TEKI_NM1
@@ -690,8 +690,8 @@ Partial Public Class InventoryEntryForm
 
         ' An empty code leaves the two name fields as they are. Only an unknown code clears them.
         If txtTekiCd.Text <> "" Then
-            If MasterLookup.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
-                With MasterLookup.gusrFK02_Tekiyou
+            If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
+                With FK02.gusrFK02_Tekiyou
                     txtTekiCd.Text = .TEKI_CD
                     txtTekiNm1.Text = .TEKI_NM1
                     txtTekiNm2.Text = .TEKI_NM2

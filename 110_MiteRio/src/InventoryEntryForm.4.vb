@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 
 Partial Public Class InventoryEntryForm
 
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
     '--- 画面定数
@@ -56,7 +56,7 @@ Partial Public Class InventoryEntryForm
         Handles txtEditorYmd.KeyDown, cboEditor_Denku.KeyDown, cboEditor_Tani.KeyDown, cboEditor_Hinsyu.KeyDown, cboEditor_Bikou.KeyDown
         ' While a combo or date drop-down is open, keys are left to the drop-down instead of the
         ' list handler.
-        If Not ControlHelpers.GetCustomControlIsDroppedDown(sender) AndAlso Not e.Handled Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(sender) AndAlso Not e.Handled Then
             FncItiranKeyDown(sender, e)
         End If
     End Sub
@@ -82,7 +82,7 @@ Partial Public Class InventoryEntryForm
             If txtEditorStr_Cd.Text.Trim <> "" Then
                 ' The product master is opened for the trimmed code only when the code is
                 ' non-empty and the master's permission allows use.
-                If AppGlobals.FK01_Kengen_CanUse(Me.m_nKyokaKbn_HinMst) = True Then
+                If FK01.FK01_Kengen_CanUse(Me.m_nKyokaKbn_HinMst) = True Then
                     KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtEditorStr_Cd.Text.Trim)
                 End If
             End If
@@ -120,7 +120,7 @@ Partial Public Class InventoryEntryForm
                         Case 2
                             '商品マスタボタン
                             If txtEditorStr_Cd.Text.Trim <> "" Then
-                                If AppGlobals.FK01_Kengen_CanUse(Me.m_nKyokaKbn_HinMst) = True Then
+                                If FK01.FK01_Kengen_CanUse(Me.m_nKyokaKbn_HinMst) = True Then
                                     e.Handled = True
                                     KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtEditorStr_Cd.Text.Trim)
                                 End If

@@ -1,7 +1,7 @@
 Imports System.Text
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " 定数定義 "
 
@@ -423,25 +423,25 @@ Partial Public Class InventoryEntryForm
             '2015.07.14 End
 
             '数量
-            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_SUR, MasterCommon.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, _
+            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, _
                                                      FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, _
                                                      CType(2, FarPoint.Win.Spread.CellType.LeadingZero))
             If pc_Retu <> 0 Then Exit Function
 
             '重量
-            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_JUR, MasterCommon.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, _
+            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, _
                                                      FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, _
                                                      CType(2, FarPoint.Win.Spread.CellType.LeadingZero))
             If pc_Retu <> 0 Then Exit Function
 
             '単価
-            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_TANKA, MasterCommon.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, _
+            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, _
                                                      FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, _
                                                      CType(2, FarPoint.Win.Spread.CellType.LeadingZero))
             If pc_Retu <> 0 Then Exit Function
 
             '重量単価
-            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_JUR_TANKA, MasterCommon.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, _
+            pc_Retu = SpdComm.AddNamedStyle_Currency(MainSpread, C_STYLENAME_JUR_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, _
                                                      FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, _
                                                      CType(2, FarPoint.Win.Spread.CellType.LeadingZero))
             If pc_Retu <> 0 Then Exit Function
@@ -716,7 +716,7 @@ Partial Public Class InventoryEntryForm
                             .CellStyleNm = C_STYLENAME_INTEGER
                             ' Hidden fields start from the enum defaults shown here, so new rows
                             ' carry these flags until the row is filled.
-                            .ValueAsNewRow = CommonDefinitions2.genmLotFl.Normal
+                            .ValueAsNewRow = FKDef.genmLotFl.Normal
 
                         Case fldId.syunyukoSur
                             .CellStyleNm = C_STYLENAME_JUR
@@ -728,15 +728,15 @@ Partial Public Class InventoryEntryForm
 
                         Case fldId.zaikoYouhi    '在庫要否
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = CommonDefinitions2.StockControlFlag.NotNeed
+                            .ValueAsNewRow = FKDef.StockControlFlag.NotNeed
 
                         Case fldId.genkaHouhou   '原価方法
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = CommonDefinitions2.genmGenkaHou.StandardCost
+                            .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
 
                         Case fldId.kngHsuFl      '金額端数処理
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = CommonDefinitions2.genmKngHsuFl.Down
+                            .ValueAsNewRow = FKDef.genmKngHsuFl.Down
 
                         Case fldId.jutyuJurTanka  '重量単価
                             .CellStyleNm = C_STYLENAME_TANKA
@@ -806,7 +806,7 @@ Partial Public Class InventoryEntryForm
 
 
             'コントロールへのショートカット-エディタの適用
-            ControlHelpers.SetShortcuts(Me, GcShortcut1, lst_ShortcutCtl.ToArray, False)
+            CtlDef.SetShortcuts(Me, GcShortcut1, lst_ShortcutCtl.ToArray, False)
 
             Return 0
         Catch ex As Exception
@@ -833,18 +833,18 @@ Partial Public Class InventoryEntryForm
             With m_SpdInfo.Fld(fldId.tanaNm)
                 ' The column header is addressed with the field's Dan as the header row. The
                 ' header is therefore expected to have one row per record Dan.
-                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = MasterCommon.gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
             '在庫数量のフォーマット
-            Select Case MasterCommon.gunyTANA_SUR_KBN
-                Case CommonDefinitions2.genmTanaSurKbn.Jur : m_sZaikoSurFormat = MasterCommon.gstrFmtJurSyosuDisp
-                Case CommonDefinitions2.genmTanaSurKbn.Nagasa : m_sZaikoSurFormat = MasterCommon.gstrFmtNagasaSyosuDisp
-                Case Else : m_sZaikoSurFormat = MasterCommon.gstrFmtSurSyosuDisp
+            Select Case FK01.gunyTANA_SUR_KBN
+                Case FKDef.genmTanaSurKbn.Jur : m_sZaikoSurFormat = FK01.gstrFmtJurSyosuDisp
+                Case FKDef.genmTanaSurKbn.Nagasa : m_sZaikoSurFormat = FK01.gstrFmtNagasaSyosuDisp
+                Case Else : m_sZaikoSurFormat = FK01.gstrFmtSurSyosuDisp
             End Select
 
             '入り数
-            If MasterCommon.gunyUSE_IRISU_CASE <> CommonDefinitions2.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_IRISU_CASE <> FKDef.genmKyokaKbn.Ari Then
                 With m_SpdInfo.Fld(fldId.outLotKin)
                     .IsYuko = False
                     .IsDisp = False

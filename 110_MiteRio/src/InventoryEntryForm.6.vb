@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '現在編集中のセル位置
 
@@ -79,7 +79,7 @@ Partial Public Class InventoryEntryForm
                     SetChildCtrlEnabled(CType(pnlKey, Control), True)
 
                     '採番方法によってKEY項目の入力可不可を制御
-                    If m_Saiban.SAIBANHOU = CommonDefinitions2.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
 
                         ' With automatic numbering the number is provisional and cannot be typed.
                         lblDenNo_Title.Text = "伝票No"
@@ -175,7 +175,7 @@ Partial Public Class InventoryEntryForm
 
                     '新規モードのヘッダ入力へ移行するときだけ必要の無い項目を入力不可にする
                     '採番方法が入力指定の場合は、入力可とする。
-                    If PI_Mode = MyMode.AddEntry And m_Saiban.SAIBANHOU = CommonDefinitions2.genmSaibanHou.Nyuryoku Then
+                    If PI_Mode = MyMode.AddEntry And m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
 
                         ' Enabled is set as well because the key panel children were just
                         ' disabled.

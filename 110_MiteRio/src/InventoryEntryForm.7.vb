@@ -1,5 +1,5 @@
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "エディタ設定"
     '=========================================================================
@@ -55,8 +55,8 @@ Partial Public Class InventoryEntryForm
                         With txtEditorStr_Cd
                             .MaxLength = 14
                             .AllowSpace = GrapeCity.Win.Editors.AllowSpace.None
-                            .Format = MasterCommon.gusrEditerCharSet_MstCd.Format
-                            .ImeMode = MasterCommon.gusrEditerCharSet_MstCd.ImeMode
+                            .Format = FK01.gusrEditerCharSet_MstCd.Format
+                            .ImeMode = FK01.gusrEditerCharSet_MstCd.ImeMode
                             .ContentAlignment = Drawing.ContentAlignment.MiddleLeft
                             If SetFlg Then
                                 .SideButtons(0).Visible = GrapeCity.Win.Editors.ButtonVisibility.ShowAlways
@@ -138,7 +138,7 @@ Partial Public Class InventoryEntryForm
                                 .MaxLength = 12
                                 .ContentAlignment = Drawing.ContentAlignment.MiddleLeft
                                 .AllowSpace = GrapeCity.Win.Editors.AllowSpace.Narrow
-                                .Format = MasterCommon.gusrEditerCharSet_MstCd.Format
+                                .Format = FK01.gusrEditerCharSet_MstCd.Format
                                 .ImeMode = ImeMode.Disable
                                 .SideButtons(0).Visible = GrapeCity.Win.Editors.ButtonVisibility.ShowAlways
 
@@ -214,8 +214,8 @@ Partial Public Class InventoryEntryForm
                             .orgMaxValue = 9999999
                             ' The decimal places come from shared settings, so the range here
                             ' covers whole digits only.
-                            .SetInputFields(7, MasterCommon.gKetaJUR_SYOSU_DISP, "")
-                            .SetDisplayFields(MasterCommon.gKetaJUR_SYOSU_DISP, ",")
+                            .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = GrapeCity.Win.Editors.ButtonVisibility.NotShown
                             .ReadOnly = False
                         End With
@@ -227,8 +227,8 @@ Partial Public Class InventoryEntryForm
                         With txtEditorNum
                             .orgMinValue = -9999999
                             .orgMaxValue = 9999999
-                            .SetInputFields(7, MasterCommon.gKetaSUR_SYOSU_DISP, "")
-                            .SetDisplayFields(MasterCommon.gKetaSUR_SYOSU_DISP, ",")
+                            .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = GrapeCity.Win.Editors.ButtonVisibility.NotShown
                             .ReadOnly = False
                         End With
@@ -246,8 +246,8 @@ Partial Public Class InventoryEntryForm
                         With txtEditorNum
                             .orgMinValue = -999999999
                             .orgMaxValue = 999999999
-                            .SetInputFields(9, MasterCommon.gKetaTANKA_SYOSU_DISP, "")
-                            .SetDisplayFields(MasterCommon.gKetaTANKA_SYOSU_DISP, ",")
+                            .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
+                            .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                             .SideButtons(0).Visible = GrapeCity.Win.Editors.ButtonVisibility.NotShown
                             .ReadOnly = False
                         End With

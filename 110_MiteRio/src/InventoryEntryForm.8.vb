@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "入力処理(CELL)"
 
@@ -100,7 +100,7 @@ Partial Public Class InventoryEntryForm
             strTrg = SpdComm.GetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f23_Denku).Dan, m_SpdInfo.Fld(ColsFK13.f23_Denku).Retu)
 
             '伝区Idxを再取得
-            DenkuLookup.FK07_GetDenkuIdx(m_Denku, strTrg)
+            FK07.FK07_GetDenkuIdx(m_Denku, strTrg)
 
             Select Case iTgtCol
                 Case ColsFK13.f1_Denku_Nm : '伝区
@@ -124,11 +124,11 @@ Partial Public Class InventoryEntryForm
                     ElseIf strTgtText = m_MeisaiInput_Hin.HIN_CD Then
                         '変更なし
 
-                    ElseIf MasterLookup.FK02_Search_Hin(strTgtText, False, MasterLookup.UsageKind.SiyoOn, "", "", "", 1, 0, 0, "", 0, 0, 0, 0) = 0 Then
+                    ElseIf FK02.FK02_Search_Hin(strTgtText, False, FK02.UsageKind.SiyoOn, "", "", "", 1, 0, 0, "", 0, 0, 0, 0) = 0 Then
                         ' Search result 0 means the item was found, and the record is taken from
                         ' the shared MasterLookup field. If the code equals the buffered one, the
                         ' buffer is kept, but the cell is still rewritten and recalculated.
-                        m_MeisaiInput_Hin = MasterLookup.gusrFK02_Hin
+                        m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                     Else
                         'なければクリア
                         CType(m_curEditor, Ctl_GcColorText).Text = ""
@@ -162,10 +162,10 @@ Partial Public Class InventoryEntryForm
                     If m_MeisaiInput_Souko.SOUKO_CD.Trim = "" Then
                         '-- 名称のみを入力し、コードを入力していない場合、名称による再検索処理を行う
                         '倉庫マスタから検索   倉庫名が入力されている場合、あいまい検索を行う
-                        MasterLookup.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, MasterLookup.UsageKind.SiyoAll, "", -1)
-                        m_MeisaiInput_Souko.SOUKO_CD = MasterLookup.gusrFK02_Souko.SOUKO_CD
-                        m_MeisaiInput_Souko.SOUKO_RM = MasterLookup.gusrFK02_Souko.SOUKO_RM
-                        m_MeisaiInput_Souko.Souko_JIGYOU_CD = MasterLookup.gusrFK02_Souko.JIGYOU_CD
+                        FK02.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, FK02.UsageKind.SiyoAll, "", -1)
+                        m_MeisaiInput_Souko.SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD
+                        m_MeisaiInput_Souko.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM
+                        m_MeisaiInput_Souko.Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD
                     End If
 
                     SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f5_SoukoCd).Dan, m_SpdInfo.Fld(ColsFK13.f5_SoukoCd).Retu, m_MeisaiInput_Souko.SOUKO_CD, blnHasData)
@@ -187,8 +187,8 @@ Partial Public Class InventoryEntryForm
                     ' The item is fetched again from this row's 品番 cell rather than from
                     ' m_MeisaiInput_Hin, which is a single buffer shared by all rows.
                     Dim strHinCdRuiCd As String = SpdComm.GetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f2_Hin_CD).Dan, m_SpdInfo.Fld(ColsFK13.f2_Hin_CD).Retu)
-                    MasterLookup.FK02_Search_Hin(strHinCdRuiCd, False, MasterLookup.UsageKind.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
-                    m_MeisaiInput_Hin = MasterLookup.gusrFK02_Hin
+                    FK02.FK02_Search_Hin(strHinCdRuiCd, False, FK02.UsageKind.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+                    m_MeisaiInput_Hin = FK02.gusrFK02_Hin
 
                     SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f10_Pcode).Dan, m_SpdInfo.Fld(ColsFK13.f10_Pcode).Retu, strTgtText, blnHasData)
                     If blnHasData Then
@@ -213,7 +213,7 @@ Partial Public Class InventoryEntryForm
                     End If
                 Case ColsFK13.f16_tani
                     ' The unit text is cut to 4 by Com06_StrCut before it is stored.
-                    strTgtText = DateFormatter.Com06_StrCut(strTgtText, 4, "L", False).Trim
+                    strTgtText = Com06.Com06_StrCut(strTgtText, 4, "L", False).Trim
                     SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f16_tani).Dan, m_SpdInfo.Fld(ColsFK13.f16_tani).Retu, strTgtText, blnHasData)
 
                 Case ColsFK13.f17_Tanka
@@ -247,18 +247,18 @@ Partial Public Class InventoryEntryForm
                         ' previous value.
                         If SplitList.Count - 1 = 0 Then '単一行の場合
 
-                            str1 = DateFormatter.Com06_StrCut(SplitList(0).Trim, 20, "L", False).Trim
+                            str1 = Com06.Com06_StrCut(SplitList(0).Trim, 20, "L", False).Trim
                             SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Dan, m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Retu, str1, blnHasData)
                         Else '複数行の場合
 
                             For iLoop = 0 To SplitList.Count - 1
                                 Select Case iLoop
                                     Case 0
-                                        str1 = DateFormatter.Com06_StrCut(SplitList(iLoop).Trim, 20, "L", False).Trim
+                                        str1 = Com06.Com06_StrCut(SplitList(iLoop).Trim, 20, "L", False).Trim
                                         SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Dan, m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Retu, str1, blnHasData)
 
                                     Case 1
-                                        str2 = DateFormatter.Com06_StrCut(SplitList(iLoop).Trim, 20, "L", False).Trim
+                                        str2 = Com06.Com06_StrCut(SplitList(iLoop).Trim, 20, "L", False).Trim
                                         SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Dan, m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Retu, str2, blnHasData)
 
                                 End Select
@@ -273,7 +273,7 @@ Partial Public Class InventoryEntryForm
                     End If
 
                 Case ColsFK13.f20_KataSikiNO_Under5
-                    strTgtText = DateFormatter.Com06_StrCut(strTgtText, 20, "L", False).Trim
+                    strTgtText = Com06.Com06_StrCut(strTgtText, 20, "L", False).Trim
                     SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Dan, m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Retu, strTgtText, blnHasData)
 
                 ' A column whose editor has a Tag but no branch here is reported as an error, and
@@ -331,7 +331,7 @@ Partial Public Class InventoryEntryForm
         Dim strTgtMsg As String = ""
         Try
             '-- ドロップダウン表示中は処理しない
-            If ControlHelpers.GetCustomControlIsDroppedDown(sender) Then Exit Try
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then Exit Try
 
             '-- イベントを発生したコントロール毎の処理
             Select Case e.KeyCode

@@ -1,5 +1,5 @@
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ' -------------------------------------
     ' 説明欄に入力説明を表示する
@@ -80,15 +80,15 @@ Partial Public Class InventoryEntryForm
                     Case 1 : lblSetumei.Text = "【伝区】リストから選択して下さい"
                     Case 2 : lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
                     Case 3 : lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
-                    Case 4 : lblSetumei.Text = "【" & MasterCommon.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & MasterCommon.gstrKIKAKU_TITLE & "が自動設定されます"
+                    Case 4 : lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
                     Case 7 : lblSetumei.Text = "【LOTNo】ロット管理商品の場合に入力します。F4(space)=ﾛｯﾄ別在庫一覧、F3=ﾛｯﾄ別在庫一覧（在庫数量0以下の過去履歴用）"
                     Case 8 : lblSetumei.Text = "【LOT連番】LOTNo入力時に自動表示されます"
                     Case 9 : lblSetumei.Text = "【賞味期限】ロット管理商品の場合に賞味期限を入力します"
                     Case 10 : lblSetumei.Text = "【原単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できます。この指定に応じて金額が自動計算されます"
                     ' Quantity-per-case and case-count help appear only when case entry is in use.
                     ' Otherwise the label stays empty from the reset at the top.
-                    Case 11 : If MasterCommon.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then lblSetumei.Text = "【入数】商品コード入力時にマスタの標準入数が自動設定されます"  '入数
-                    Case 12 : If MasterCommon.gunyUSE_IRISU_CASE = CommonDefinitions2.genmKyokaKbn.Ari Then lblSetumei.Text = "【ケース数】商品コード入力時に1が自動設定されます"  'ケース数
+                    Case 11 : If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then lblSetumei.Text = "【入数】商品コード入力時にマスタの標準入数が自動設定されます"  '入数
+                    Case 12 : If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then lblSetumei.Text = "【ケース数】商品コード入力時に1が自動設定されます"  'ケース数
                     Case 15 : lblSetumei.Text = "【重量】原単価区分＝K の場合、重量×単価で金額が計算されます"
                     Case 13 : lblSetumei.Text = "【重量単位】商品コード入力時にマスタの重量単位が自動表示されます"
                     Case 14 : lblSetumei.Text = "【数量】原単価区分＝P の場合、数量×単価で金額が計算されます"
@@ -120,14 +120,14 @@ Partial Public Class InventoryEntryForm
 
         Try
             ' 採番マスタより、登録用伝票№を取得する
-            If MasterCommon.FK01_GetSaiban(False, "7", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, strErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
+            If FK01.FK01_GetSaiban(False, "7", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, strErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
                 Exit Try
             End If
 
             ' With manual numbering (Nyuryoku) the voucher number is left blank and focused for
             ' the user to type. Otherwise the assigned number is shown and focus goes to the
             ' processing type.
-            If m_Saiban.SAIBANHOU = CommonDefinitions2.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 strDenNo = ""
                 PS_Control = Me.txtDenNo
             Else
@@ -305,17 +305,17 @@ Partial Public Class InventoryEntryForm
                 ' A new voucher takes the default voucher date, and its out and in dates start
                 ' equal to it.
                 .DEN_YMD = m_KjnDate.DefaultDenYmd
-                .TAN_CD = MasterCommon.gstrInpMan
+                .TAN_CD = FK01.gstrInpMan
                 .OUT_YMD = .DEN_YMD
                 .IN_YMD = .DEN_YMD
 
                 ' A negative result ends setup. A zero result fills the in-transit warehouse from
                 ' the lookup. Any other result leaves it blank.
-                iRet = MasterLookup.FK02_Search_Souko("", False, MasterLookup.FK02Siyokbn.SiyoOn, "", 3)
+                iRet = FK02.FK02_Search_Souko("", False, FK02.FK02Siyokbn.SiyoOn, "", 3)
                 If iRet < 0 Then Exit Try
                 If iRet = 0 Then
-                    .IDOSOUKO_CD = MasterLookup.gusrFK02_Souko.SOUKO_CD
-                    .IDOSOUKO_RM = MasterLookup.gusrFK02_Souko.SOUKO_RM
+                    .IDOSOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD
+                    .IDOSOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM
                 End If
             End With
             ' Each setup step returns 0 on success. Any other value ends setup and leaves the
@@ -466,12 +466,12 @@ Partial Public Class InventoryEntryForm
             Call HensuuClear_On_DataInput()
 
             ' 採番マスタより、登録用伝票№を取得する
-            If MasterCommon.FK01_GetSaiban(False, "7", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, strErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
+            If FK01.FK01_GetSaiban(False, "7", m_KjnDate.DefaultDenYmd, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, strErrMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO) <> 0 Then
                 Exit Try
             End If
 
             ' With manual numbering the number is left blank for the user to enter.
-            If m_Saiban.SAIBANHOU <> CommonDefinitions2.genmSaibanHou.Nyuryoku Then strDenNo = m_Saiban.DEN_NO
+            If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then strDenNo = m_Saiban.DEN_NO
 
             With Me.txtDenNo
                 .Text = strDenNo
@@ -718,8 +718,8 @@ Partial Public Class InventoryEntryForm
             lblIdoSoukoRm.Text = PI_HdNew.IDOSOUKO_RM
 
             '担当者CD
-            If MasterLookup.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, MasterLookup.FK02Siyokbn.SiyoAll, "", "") < 0 Then Exit Function
-            m_Tanto = MasterLookup.gusrFK02_Tanto
+            If FK02.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then Exit Function
+            m_Tanto = FK02.gusrFK02_Tanto
             With Me.txtTanCd
                 ' Codes and names from the staff master are trimmed before display.
                 .Text = m_Tanto.TAN_CD.Trim : .Modified = False

@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports MiteRio.FKDef_D41_01
 Imports FarPoint.Win.Spread
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'SPD用クラス
 
@@ -34,7 +34,7 @@ Partial Public Class InventoryEntryForm
 
         Dim KjnDataNO As Integer = 0
 
-        Dim GenMst As CommonDefinitions2.StockControlFlag = Nothing
+        Dim GenMst As FKDef.StockControlFlag = Nothing
 
         Dim MeiSur As Decimal = 0
         Dim MeiJur As Decimal = 0
@@ -185,7 +185,7 @@ Partial Public Class InventoryEntryForm
         Dim SumRec As FK11.gtypFK11RuikeiSum = Nothing
         Dim SumRec2 As FK11.gtypFK11RuikeiSum = Nothing
 
-        Dim GenMst As CommonDefinitions2.StockControlFlag = Nothing
+        Dim GenMst As FKDef.StockControlFlag = Nothing
 
         Dim HtuSur As Decimal = 0
         Dim HtuJur As Decimal = 0
@@ -315,7 +315,7 @@ Partial Public Class InventoryEntryForm
                     PO_GenZaiko.JituJur = ZaikoM.ST_KAZN_JUR + SumRec.JUR
                     '現在の有効在庫数
                     '選択による
-                    If MasterCommon.gunyYUKOUZAIKO_KBN = CommonDefinitions2.genmYukoZaikoKbn.Yes Then
+                    If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
                         ' When the available-stock setting is Yes, allocations are added. Opening
                         ' 100, accumulation 40, allocations 15 and shortage 10 give 145; with the
                         ' setting off they give 130.

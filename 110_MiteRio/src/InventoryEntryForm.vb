@@ -12,7 +12,7 @@ Imports MiteRio.FK13
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class InventoryEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -42,7 +42,7 @@ Partial Public Class InventoryEntryForm
     Private Const C_SPD_DANSUU_ONELINE As Integer = 2
 
     Private Const C_HINMST_PGID As String = "M52"
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
+    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 
     Private Const C_STYLENAME_CHK As String = "styChk"
     Private Const C_STYLENAME_TEXT As String = "styText"
@@ -78,7 +78,7 @@ Partial Public Class InventoryEntryForm
     '削除　訂正対象伝票
     Private m_Target As typTarget
 
-    Private m_DenkuNskAll() As DenkuLookup.gtypFK07Denku
+    Private m_DenkuNskAll() As FK07.gtypFK07Denku
 
 
     '画面項目,グリッド項目に設置されているコントロールの制御値 利用可否を表す(0:利用不可、1:利用可)
@@ -90,23 +90,23 @@ Partial Public Class InventoryEntryForm
     Private m_NskOld As StockMovementClass.MovementHeader
     '新伝票(画面へのセットや採番などを行ったデータ)
     Private m_NskNew As StockMovementClass.MovementHeader
-    Private m_Saiban As MasterCommon.typSaiban
+    Private m_Saiban As FK01.typSaiban
 
     '在庫移動元倉庫
     Private m_NyuSouko As typSouko
     '在庫移動先倉庫
     Private m_SyuSouko As typSouko
 
-    Private m_Tanto As MasterLookup.gtypTanto_Rec
+    Private m_Tanto As FK02.gtypTanto_Rec
 
-    Private m_InpMan As MasterLookup.gtypTanto_Rec
-    Private m_Denku() As DenkuLookup.gtypFK07Denku
+    Private m_InpMan As FK02.gtypTanto_Rec
+    Private m_Denku() As FK07.gtypFK07Denku
     Private m_nInitDenkuIdx As Integer
-    Private m_Hinsyu() As DenkuLookup.gtypFK07Hinsyu
-    Private m_Tani() As DenkuLookup.gtypFK07Tani
-    Private m_Bikou() As DenkuLookup.gtypFK07Bikou
+    Private m_Hinsyu() As FK07.gtypFK07Hinsyu
+    Private m_Tani() As FK07.gtypFK07Tani
+    Private m_Bikou() As FK07.gtypFK07Bikou
 
-    Private m_MeisaiInput_Hin As MasterLookup.gtypHin_Rec
+    Private m_MeisaiInput_Hin As FK02.gtypHin_Rec
     Private m_MeisaiInput_LotNo As FK13Lot.SelectedLot
     Private m_MeisaiInput_Souko As FK13.gtypFK13SelData
 

@@ -110,17 +110,17 @@ Module MDL_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'プログラムＩＤ保存
-                MasterCommon.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '初期処理実行
-                If MasterCommon.FK01_Initialize(True, rtn) <> 0 Then
+                If FK01.FK01_Initialize(True, rtn) <> 0 Then
                     ' FK01_Finalize is skipped; Finally still shows any text in rtn and releases
                     ' the mutex.
                     Exit Try
                 End If
 
                 '操作ログ書込
-                MasterCommon.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 'メイン画面起動
                 Dim f As InventoryEntryForm = New InventoryEntryForm()
@@ -133,7 +133,7 @@ Module MDL_Main
                 End If
 
                 '終了処理実行
-                MasterCommon.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

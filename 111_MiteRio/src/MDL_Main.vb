@@ -59,13 +59,13 @@ Module MDL_Main
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                FormatConstants.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' A nonzero result skips the form, and Finally shows strStartupMsg.
-                If FormatConstants.FK01_Initialize(True, strStartupMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, strStartupMsg) <> 0 Then
                     Exit Try
                 End If
 
-                FormatConstants.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim dlgForm As StocktakeEntryForm = New StocktakeEntryForm
                 'システムの中で初期化失敗時は強制的にAbortを返すと決めている
@@ -75,7 +75,7 @@ Module MDL_Main
                     dlgForm.Dispose()
                 End If
                 ' Runs after the form closes, but not when initialisation failed.
-                FormatConstants.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
             Exit Try
 

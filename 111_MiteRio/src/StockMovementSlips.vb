@@ -78,7 +78,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "GetDenkuFugo"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_Sql As String
         Dim WP_Ds As DataSet = Nothing
 
@@ -95,14 +95,14 @@ Public Class StockMovementSlips
             WP_Sql &= " C06_DENKU AS DK "
             WP_Sql &= "WHERE "
             WP_Sql &= " DK.DENKU_CD = '" & PI_DenkuCd & "' AND "
-            WP_Sql &= " DK.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' "
+            WP_Sql &= " DK.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             WP_Ds = New DataSet
 
 
             WP_RetCom01 = m_Com01.ExecuteAdapter(WP_Sql, WP_Ds, "")
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.Inv Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.Inv Then
                     GetDenkuFugo = 15
                     PO_ErrMsg = "伝区マスタに伝区コード＝'" & PI_DenkuCd & "'のレコードがありません。"
                     Exit Function
@@ -152,7 +152,7 @@ Public Class StockMovementSlips
                                  Optional PI_GetHdOnly As Boolean = False) As Integer
         Const WC_METHOD_NAME As String = "GetOneDenpyo"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_Sql As String
         Dim WP_Ds As DataSet = Nothing
 
@@ -175,8 +175,8 @@ Public Class StockMovementSlips
 
             'Databaseからの読み込み
             WP_RetCom01 = m_Com01.ExecuteAdapter(WP_Sql, WP_Ds, "")
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.Inv Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.Inv Then
                     GetOneDenpyo = 15
                     Exit Function
                 Else
@@ -240,7 +240,7 @@ Public Class StockMovementSlips
                                  Optional PI_GetHdOnly As Boolean = False) As Integer
         Const WC_METHOD_NAME As String = "GetDenpyoLst"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_Sql As String
         Dim WP_Ds As DataSet = Nothing
 
@@ -268,8 +268,8 @@ Public Class StockMovementSlips
 
             'Databaseからの読み込み
             WP_RetCom01 = m_Com01.ExecuteAdapter(WP_Sql, WP_Ds, "")
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.Inv Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.Inv Then
                     GetDenpyoLst = 15
                     Exit Function
                 Else
@@ -391,7 +391,7 @@ Public Class StockMovementSlips
             End If
         End With
 
-        WP_SB.AppendLine(" NSH.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine(" NSH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         WP_Sql = WP_SB.ToString
 
@@ -502,16 +502,16 @@ Public Class StockMovementSlips
         If PI_GetHdOnly = False Then
             WP_SB.AppendLine(" LEFT JOIN D42_NYUSYU_BD AS NSB ON ")
             WP_SB.AppendLine("   NSB.DATA_NO = NSH.DATA_NO AND ")
-            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN C06_DENKU AS DK2 ON ")
             WP_SB.AppendLine("   DK2.DENKU_CD = NSB.DENKU_CD AND ")
-            WP_SB.AppendLine("   DK2.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   DK2.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN M62_HIN_SYU AS HS ON ")
             WP_SB.AppendLine("   HS.HIN_SYU_CD = NSB.HIN_SYU_CD AND ")
-            WP_SB.AppendLine("   HS.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   HS.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN M50_SOUKO AS SK4 ON ")
             WP_SB.AppendLine("   SK4.SOUKO_CD = NSB.SOUKO_CD AND ")
-            WP_SB.AppendLine("   SK4.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   SK4.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN ")
             WP_SB.AppendLine("  (")
             WP_SB.AppendLine()
@@ -524,11 +524,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" LEFT JOIN D42_NYUSYU_BD AS NSB ON ")
             WP_SB.AppendLine("   NSB.DATA_NO = NSH.DATA_NO AND ")
             WP_SB.AppendLine("   NSB.DENKU_CD = '711' AND ")
-            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN D12_URI_BD AS D12 ON ")
             WP_SB.AppendLine("   D12.LOT_RENBAN = NSB.LOT_RENBAN AND ")
             WP_SB.AppendLine("   D12.LOT_RENBAN <> 0 AND ")
-            WP_SB.AppendLine("   D12.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   D12.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine("WHERE ")
             WP_SB.AppendLine(WP_Sql)
             WP_SB.AppendLine("GROUP BY ")
@@ -549,12 +549,12 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" LEFT JOIN D42_NYUSYU_BD AS NSB ON ")
             WP_SB.AppendLine("   NSB.DATA_NO = NSH.DATA_NO AND ")
             WP_SB.AppendLine("   NSB.DENKU_CD = '711' AND ")
-            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN D42_NYUSYU_BD AS D42 ON ")
             WP_SB.AppendLine("   D42.LOT_RENBAN = NSB.LOT_RENBAN AND ")
             WP_SB.AppendLine("   D42.DENKU_CD <> '711' AND ")
             WP_SB.AppendLine("   D42.LOT_RENBAN <> 0 AND ")
-            WP_SB.AppendLine("   D42.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   D42.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine("WHERE ")
             WP_SB.AppendLine(WP_Sql)
             WP_SB.AppendLine("GROUP BY ")
@@ -575,11 +575,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" LEFT JOIN D42_NYUSYU_BD AS NSB ON ")
             WP_SB.AppendLine("   NSB.DATA_NO = NSH.DATA_NO AND ")
             WP_SB.AppendLine("   NSB.DENKU_CD = '711'AND ")
-            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   NSB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN D62_PRD_BD AS D62 ON ")
             WP_SB.AppendLine("   D62.LOT_RENBAN = NSB.LOT_RENBAN AND ")
             WP_SB.AppendLine("   D62.LOT_RENBAN <> 0 AND ")
-            WP_SB.AppendLine("   D62.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   D62.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine("WHERE ")
             WP_SB.AppendLine(WP_Sql)
             WP_SB.AppendLine("GROUP BY ")
@@ -590,37 +590,37 @@ Public Class StockMovementSlips
             WP_SB.AppendLine("   D62_G.MEI_SEQ = NSB.MEI_SEQ  ")
             WP_SB.AppendLine(" LEFT JOIN R33_LOT AS R33 ON ")
             WP_SB.AppendLine(" R33.LOT_RENBAN = NSB.LOT_RENBAN AND ")
-            WP_SB.AppendLine(" R33.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine(" R33.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN M52_HIN AS HN ON ")
             WP_SB.AppendLine("   HN.HIN_CD = NSB.HIN_CD AND ")
-            WP_SB.AppendLine("   HN.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   HN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine(" LEFT JOIN D07_JYU_BD AS JB ON ")
             WP_SB.AppendLine("   JB.JDATA_NO = NSB.JDATA_NO AND ")
             WP_SB.AppendLine("   JB.JMEI_SEQ = NSB.JMEI_SEQ AND ")
-            WP_SB.AppendLine("   JB.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("   JB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         End If
         WP_SB.AppendLine(" LEFT JOIN C06_DENKU AS DK ON ")
         WP_SB.AppendLine("   DK.DENKU_CD = NSH.DENKU_CD AND ")
-        WP_SB.AppendLine("   DK.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine("   DK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         WP_SB.AppendLine(" LEFT JOIN M50_SOUKO AS SK1 ON ")
         WP_SB.AppendLine("   SK1.SOUKO_CD = NSH.NYUSOUKO_CD AND ")
-        WP_SB.AppendLine("   SK1.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine("   SK1.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         WP_SB.AppendLine(" LEFT JOIN M50_SOUKO AS SK2 ON ")
         WP_SB.AppendLine("   SK2.SOUKO_CD = NSH.SYUSOUKO_CD AND ")
-        WP_SB.AppendLine("   SK2.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine("   SK2.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         WP_SB.AppendLine(" LEFT JOIN M50_SOUKO AS SK3 ON ")
         WP_SB.AppendLine("   SK3.SOUKO_CD = NSH.IDOSOUKO_CD AND ")
-        WP_SB.AppendLine("   SK3.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine("   SK3.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         WP_SB.AppendLine(" LEFT JOIN M29_TANTO AS TN ON ")
         WP_SB.AppendLine("   TN.TAN_CD = NSH.TAN_CD AND ")
-        WP_SB.AppendLine("   TN.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine("   TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         WP_SB.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
         WP_SB.AppendLine("   JG.JIGYOU_CD = NSH.JIGYOU_CD AND ")
-        WP_SB.AppendLine("   JG.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         WP_SB.AppendLine(" LEFT JOIN M29_TANTO AS M29_INP ON ")
         WP_SB.AppendLine("   M29_INP.TAN_CD = NSH.INPMAN AND ")
-        WP_SB.AppendLine("   M29_INP.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+        WP_SB.AppendLine("   M29_INP.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         WP_SB.AppendLine("WHERE ")
         WP_SB.AppendLine(WP_Sql)
@@ -756,21 +756,21 @@ Public Class StockMovementSlips
 
         WP_Bd.DENKU_RM = CStr(PI_dr("Bd_DENKU_RM")).Trim
         WP_Bd.HIN_SYU_RM = CStr(PI_dr("HIN_SYU_RM")).Trim
-        WP_Bd.HIN_SYU_BNR = CType(CInt(PI_dr("HIN_SYU_BNR")), Definitions.genmHinSyuBnr)
+        WP_Bd.HIN_SYU_BNR = CType(CInt(PI_dr("HIN_SYU_BNR")), FKDef.genmHinSyuBnr)
 
         '商品マスタの値をセット
         WP_Bd.Hin_JIGYOU_CD = CStr(PI_dr("Hin_JIGYOU_CD")).Trim
-        WP_Bd.Hin_LOT_FL = CType(CInt(PI_dr("Hin_LOT_FL")), Definitions.genmLotFl)
+        WP_Bd.Hin_LOT_FL = CType(CInt(PI_dr("Hin_LOT_FL")), FKDef.genmLotFl)
         WP_Bd.Hin_HGEN_TNK_NUKI = CDec(PI_dr("Hin_HGEN_TNK_NUKI"))
         WP_Bd.Hin_ZAIKO_TNK_NUKI = CDec(PI_dr("Hin_ZAIKO_TNK_NUKI"))
         WP_Bd.Hin_ZAIKO_JUR_TNK_NUKI = CDec(PI_dr("Hin_ZAIKO_JUR_TNK_NUKI"))
         WP_Bd.Hin_TANI_JUR = CDec(PI_dr("Hin_TANI_JUR"))
         WP_Bd.Hin_JUR_TANI_NM = CStr(PI_dr("Hin_JUR_TANI_NM")).Trim
         WP_Bd.Hin_HIRI_SUR = CDec(PI_dr("Hin_HIRI_SUR"))
-        WP_Bd.Hin_ZAIKO_YOUHI = CType(CInt(PI_dr("Hin_ZAIKO_YOUHI")), Definitions.genmZaikoYouhi)
-        WP_Bd.Hin_GENKA_HOU = CType(CInt(PI_dr("Hin_GENKA_HOU")), Definitions.genmGenkaHou)
-        WP_Bd.Hin_TANA_HOU = CType(CInt(PI_dr("Hin_TANA_HOU")), Definitions.genmTanaHou)
-        WP_Bd.Hin_KNG_HSU_FL = CType(CInt(PI_dr("Hin_KNG_HSU_FL")), Definitions.genmKngHsuFl)
+        WP_Bd.Hin_ZAIKO_YOUHI = CType(CInt(PI_dr("Hin_ZAIKO_YOUHI")), FKDef.genmZaikoYouhi)
+        WP_Bd.Hin_GENKA_HOU = CType(CInt(PI_dr("Hin_GENKA_HOU")), FKDef.genmGenkaHou)
+        WP_Bd.Hin_TANA_HOU = CType(CInt(PI_dr("Hin_TANA_HOU")), FKDef.genmTanaHou)
+        WP_Bd.Hin_KNG_HSU_FL = CType(CInt(PI_dr("Hin_KNG_HSU_FL")), FKDef.genmKngHsuFl)
 
         If PO_Struct.Max_MEI_SEQ < WP_Bd.MEI_SEQ Then
             PO_Struct.Max_MEI_SEQ = WP_Bd.MEI_SEQ
@@ -818,7 +818,7 @@ Public Class StockMovementSlips
             End If
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> DbDefinitions.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -917,7 +917,7 @@ Public Class StockMovementSlips
         Dim WP_Ret As Integer
         Dim WP_RollBack As Boolean = False
 
-        Dim WP_Saiban As FormatConstants.typSaiban
+        Dim WP_Saiban As FK01.typSaiban
 
         Dim WP_BdStruct As New MovementLine
 
@@ -964,7 +964,7 @@ Public Class StockMovementSlips
             Next
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> DbDefinitions.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -972,7 +972,7 @@ Public Class StockMovementSlips
             End If
 
             'データNoの採番
-            If FormatConstants.FK01_GetSaiban(True,
+            If FK01.FK01_GetSaiban(True,
                                    "7",
                                    PI_HdStruct.DEN_YMD,
                                    WP_Saiban.SAIBANHOU,
@@ -986,7 +986,7 @@ Public Class StockMovementSlips
             PI_HdStruct.DATA_NO = WP_Saiban.DATA_NO
 
 
-            If WP_Saiban.SAIBANHOU <> Definitions.genmSaibanHou.Nyuryoku Then
+            If WP_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                 PI_HdStruct.DEN_NO = WP_Saiban.DEN_NO
             End If
 
@@ -1004,8 +1004,8 @@ Public Class StockMovementSlips
                     Case UpdateAction.Add
                         If WP_BdStruct.LOT_NO.Trim <> "" Then
                             If WP_BdStruct.LOT_RENBAN = 0 Then
-                                WP_Ret = FormatConstants.FK01_GetSaiban_Oya(True, "B",
-                                                                 CType(0, Definitions.genmSaibanHou), WP_BdStruct.LOT_RENBAN, PO_ErrMsg, 0, 0)
+                                WP_Ret = FK01.FK01_GetSaiban_Oya(True, "B",
+                                                                 CType(0, FKDef.genmSaibanHou), WP_BdStruct.LOT_RENBAN, PO_ErrMsg, 0, 0)
                                 If WP_Ret <> 0 Then
                                     Exit Function
                                 End If
@@ -1110,14 +1110,14 @@ Public Class StockMovementSlips
 
 
             '履歴データの作成
-            If FormatConstants.gunyRIREKI_KBN = Definitions.genmRirekiKbn.Yes Then
+            If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
 
-                WP_Ret = Insert_DR41_NYUSYU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, Definitions.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg)
+                WP_Ret = Insert_DR41_NYUSYU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg)
                 If WP_Ret <> 0 Then
                     Exit Function
                 End If
 
-                WP_Ret = Insert_DR42_NYUSYU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, Definitions.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg)
+                WP_Ret = Insert_DR42_NYUSYU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg)
                 If WP_Ret <> 0 Then
                     Exit Function
                 End If
@@ -1221,7 +1221,7 @@ Public Class StockMovementSlips
             Next
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> DbDefinitions.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -1264,8 +1264,8 @@ Public Class StockMovementSlips
                     Case UpdateAction.Add
                         If WP_BdStruct.LOT_NO.Trim <> "" Then
                             If WP_BdStruct.LOT_RENBAN = 0 Then
-                                WP_Ret = FormatConstants.FK01_GetSaiban_Oya(True, "B",
-                                                                 CType(0, Definitions.genmSaibanHou), WP_BdStruct.LOT_RENBAN, PO_ErrMsg, 0, 0)
+                                WP_Ret = FK01.FK01_GetSaiban_Oya(True, "B",
+                                                                 CType(0, FKDef.genmSaibanHou), WP_BdStruct.LOT_RENBAN, PO_ErrMsg, 0, 0)
                                 If WP_Ret <> 0 Then
                                     Exit Function
                                 End If
@@ -1282,8 +1282,8 @@ Public Class StockMovementSlips
                     Case UpdateAction.Update
                         If WP_BdStruct.LOT_NO.Trim <> "" Then
                             If WP_BdStruct.LOT_RENBAN = 0 Then
-                                WP_Ret = FormatConstants.FK01_GetSaiban_Oya(True, "B",
-                                                                 CType(0, Definitions.genmSaibanHou), WP_BdStruct.LOT_RENBAN, PO_ErrMsg, 0, 0)
+                                WP_Ret = FK01.FK01_GetSaiban_Oya(True, "B",
+                                                                 CType(0, FKDef.genmSaibanHou), WP_BdStruct.LOT_RENBAN, PO_ErrMsg, 0, 0)
                                 If WP_Ret <> 0 Then
                                     Exit Function
                                 End If
@@ -1391,16 +1391,16 @@ Public Class StockMovementSlips
             If PI_RirekiKousinFl = True Then
 
                 '履歴データの作成
-                If FormatConstants.gunyRIREKI_KBN = Definitions.genmRirekiKbn.Yes Then
+                If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
 
                     '履歴テーブルへのInsert処理
                     ' ※履歴区分がyesの時だけ
-                    WP_Ret = Insert_DR41_NYUSYU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, Definitions.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                    WP_Ret = Insert_DR41_NYUSYU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                     If WP_Ret <> 0 Then
                         Exit Function
                     End If
 
-                    WP_Ret = Insert_DR42_NYUSYU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, Definitions.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
+                    WP_Ret = Insert_DR42_NYUSYU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
                     If WP_Ret <> 0 Then
                         Exit Function
                     End If
@@ -1463,7 +1463,7 @@ Public Class StockMovementSlips
             PO_ErrMsg = ""
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> DbDefinitions.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -1481,17 +1481,17 @@ Public Class StockMovementSlips
                 Exit Function
             End If
 
-            If FormatConstants.gunyRIREKI_KBN = Definitions.genmRirekiKbn.Yes Then
+            If FK01.gunyRIREKI_KBN = FKDef.genmRirekiKbn.Yes Then
 
                 '再度入出庫情報ヘッダーの履歴テーブルへのInsert処理
-                WP_Ret = Insert_DR41_NYUSYU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, Definitions.genmLogKbn.Delete, PI_MntYmd, PO_ErrMsg)
+                WP_Ret = Insert_DR41_NYUSYU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Delete, PI_MntYmd, PO_ErrMsg)
                 If WP_Ret <> 0 Then
                     Exit Function
                 End If
 
                 '再度入出庫情報ボディの履歴テーブルへのInsert処理
                 ' ※履歴区分がyesの時だけ
-                WP_Ret = Insert_DR42_NYUSYU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, Definitions.genmLogKbn.Delete, PI_MntYmd, PO_ErrMsg)
+                WP_Ret = Insert_DR42_NYUSYU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, FKDef.genmLogKbn.Delete, PI_MntYmd, PO_ErrMsg)
                 If WP_Ret <> 0 Then
                     Exit Function
                 End If
@@ -1566,7 +1566,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "Lock_D41_NYUSYU_HD"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_Sql As String
         Dim WP_Ds As DataSet = Nothing
 
@@ -1586,11 +1586,11 @@ Public Class StockMovementSlips
 
             'すでにロックしているならばエラーとして返される(ただし、タイムアウトが短い場合に発生しない場合がある)
             WP_RetCom01 = m_Com01.ExecuteAdapter(WP_Sql, WP_Ds, "")
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため更新できません。" & vbCrLf & "(入出庫データヘッダ　データNo[" & PI_DataNo & "])"
                     Exit Function
-                ElseIf WP_RetCom01 = DbDefinitions.Com01Err.Inv Then
+                ElseIf WP_RetCom01 = Com01Def.Com01Err.Inv Then
                     Lock_D41_NYUSYU_HD = -150
                     PO_ErrMsg = "対象の入出庫データは他端末もしくは自端末により削除されています。" & vbCrLf &
                                 "(入出庫データヘッダ　データNo[" & PI_DataNo & "])"
@@ -1651,7 +1651,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "Insert_D41_NYUSYU_HD"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_SB As New System.Text.StringBuilder
 
         Insert_D41_NYUSYU_HD = -255
@@ -1710,8 +1710,8 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" '" & Replace(PI_HdStruct.BUKA_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_HdStruct.JIGYOU_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_HdStruct.TEKI_CD, "'", "''") & "', ")
-            WP_SB.AppendLine(" N'" & DateFormatter.Com06_ForSql(PI_HdStruct.TEKI_NM1, False) & "', ")
-            WP_SB.AppendLine(" N'" & DateFormatter.Com06_ForSql(PI_HdStruct.TEKI_NM2, False) & "', ")
+            WP_SB.AppendLine(" N'" & Com06.Com06_ForSql(PI_HdStruct.TEKI_NM1, False) & "', ")
+            WP_SB.AppendLine(" N'" & Com06.Com06_ForSql(PI_HdStruct.TEKI_NM2, False) & "', ")
             WP_SB.AppendLine(" " & PI_HdStruct.SYOUNIN & ", ")
             WP_SB.AppendLine(" " & PI_HdStruct.CHECK_FL & ", ")
             WP_SB.AppendLine(" " & PI_HdStruct.DENH_FL & ", ")
@@ -1732,7 +1732,7 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" " & WP_BdTotalZeiOff & ", ")   'TOTAL_KIN
             WP_SB.AppendLine(" " & WP_BdCut & ", ")             'LINE_CNT
             WP_SB.AppendLine(" 'D51', ")             'MNT_PG_ID
-            WP_SB.AppendLine(" N'" & FormatConstants.gstrTanmatuName & "', ")
+            WP_SB.AppendLine(" N'" & FK01.gstrTanmatuName & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
@@ -1741,11 +1741,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(") ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.PrKeyErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.PrKeyErr Then
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(入出庫データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Function
-                ElseIf WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+                ElseIf WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(入出庫データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Function
                 Else
@@ -1785,7 +1785,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "Update_D41_NYUSYU_HD"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
 
         Dim WP_SB As New System.Text.StringBuilder
         Dim WP_RetCnt As Integer
@@ -1811,8 +1811,8 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" BUKA_CD = '" & Replace(PI_HdStruct.BUKA_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" JIGYOU_CD = '" & Replace(PI_HdStruct.JIGYOU_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" TEKI_CD = '" & Replace(PI_HdStruct.TEKI_CD, "'", "''") & "', ")
-            WP_SB.AppendLine(" TEKI_NM1 = N'" & DateFormatter.Com06_ForSql(PI_HdStruct.TEKI_NM1, False) & "', ")
-            WP_SB.AppendLine(" TEKI_NM2 = N'" & DateFormatter.Com06_ForSql(PI_HdStruct.TEKI_NM2, False) & "', ")
+            WP_SB.AppendLine(" TEKI_NM1 = N'" & Com06.Com06_ForSql(PI_HdStruct.TEKI_NM1, False) & "', ")
+            WP_SB.AppendLine(" TEKI_NM2 = N'" & Com06.Com06_ForSql(PI_HdStruct.TEKI_NM2, False) & "', ")
             WP_SB.AppendLine(" SYOUNIN = " & PI_HdStruct.SYOUNIN & ", ")
             WP_SB.AppendLine(" CHECK_FL = " & PI_HdStruct.CHECK_FL & ", ")
             WP_SB.AppendLine(" DENH_FL = " & PI_HdStruct.DENH_FL & ", ")
@@ -1830,7 +1830,7 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" TOTAL_KIN = " & WP_BdTotalZeiOff & ", ")
             WP_SB.AppendLine(" LINE_CNT = " & WP_BdCut & ", ")
             WP_SB.AppendLine(" MNT_PG_ID = 'D51', ")         'MNT_PG_ID
-            WP_SB.AppendLine(" MNT_PC_NM = N'" & FormatConstants.gstrTanmatuName & "', ")
+            WP_SB.AppendLine(" MNT_PC_NM = N'" & FK01.gstrTanmatuName & "', ")
             WP_SB.AppendLine(" MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" CHG_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" INPMAN = '" & Replace(PI_HdStruct.INPMAN, "'", "''") & "', ")
@@ -1840,8 +1840,8 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" KAISYA_CD = '" & Replace(PI_HdStruct.KAISYA_CD, "'", "''") & "' ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), WP_RetCnt)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(入出庫データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])"
                     Exit Function
                 Else
@@ -1890,7 +1890,7 @@ Public Class StockMovementSlips
         Try
             PO_ErrMsg = ""
 
-            Dim WP_RetCom01 As DbDefinitions.Com01Err
+            Dim WP_RetCom01 As Com01Def.Com01Err
             Dim WP_Sql As String
             WP_Sql = ""
             WP_Sql &= "DELETE FROM D41_NYUSYU_HD "
@@ -1900,8 +1900,8 @@ Public Class StockMovementSlips
 
             ' Delete発行
             WP_RetCom01 = m_Com01.RunSql(WP_Sql, 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(入出庫データヘッダ　データNo[" & PI_DataNo & "])"
                     Exit Function
                 Else
@@ -1944,7 +1944,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "Insert_D42_NYUSYU_BD"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
 
         Dim WP_SB As New System.Text.StringBuilder
 
@@ -1998,25 +1998,25 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" " & PI_BdStruct.LINE_NO & ", ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.DENKU_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" " & PI_BdStruct.JDATA_NO & ", ")
-            WP_SB.AppendLine(" '" & DateFormatter.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")
+            WP_SB.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")
             WP_SB.AppendLine(" " & PI_BdStruct.JMEI_SEQ & ", ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.HIN_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" " & PI_BdStruct.LOT_RENBAN & ", ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.LOT_NO, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.SELL_BY_YMD, "'", "''") & "', ")
-            WP_SB.AppendLine(" N'" & DateFormatter.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")
-            WP_SB.AppendLine(" N'" & DateFormatter.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")
+            WP_SB.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")
+            WP_SB.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.SOUKO_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.HIN_SYU_CD, "'", "''") & "', ")
-            WP_SB.AppendLine(" N'" & DateFormatter.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")
-            WP_SB.AppendLine(" N'" & DateFormatter.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")
+            WP_SB.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")
+            WP_SB.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.KAZEI_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_BdStruct.G_TANKA_FL, "'", "''") & "', ")
             WP_SB.AppendLine(" " & PI_BdStruct.IRI_SUR & ", ")
             WP_SB.AppendLine(" " & PI_BdStruct.CASE_SUR & ", ")
             WP_SB.AppendLine(" " & PI_BdStruct.TANI_JUR & ", ")
             WP_SB.AppendLine(" " & PI_BdStruct.SUR & ", ")
-            WP_SB.AppendLine(" N'" & DateFormatter.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")
+            WP_SB.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")
             If PI_BdStruct.JUR <= 9999999 Then
                 WP_SB.AppendLine(" " & PI_BdStruct.JUR & ", ")
             Else
@@ -2036,11 +2036,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(") ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.PrKeyErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.PrKeyErr Then
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(入出庫データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Function
-                ElseIf WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+                ElseIf WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(入出庫データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Function
                 Else
@@ -2082,7 +2082,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "Update_D42_NYUSYU_BD"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
 
         Dim WP_SB As New System.Text.StringBuilder
         Dim WP_RetCnt As Integer
@@ -2097,25 +2097,25 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" LINE_NO = " & PI_BdStruct.LINE_NO & ", ")
             WP_SB.AppendLine(" DENKU_CD = '" & Replace(PI_BdStruct.DENKU_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" JDATA_NO = " & PI_BdStruct.JDATA_NO & ", ")
-            WP_SB.AppendLine(" JYU_NO = '" & DateFormatter.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")
+            WP_SB.AppendLine(" JYU_NO = '" & Com06.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")
             WP_SB.AppendLine(" JMEI_SEQ = " & PI_BdStruct.JMEI_SEQ & ", ")
             WP_SB.AppendLine(" HIN_CD = '" & Replace(PI_BdStruct.HIN_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" LOT_RENBAN = " & PI_BdStruct.LOT_RENBAN & ", ")
             WP_SB.AppendLine(" LOT_NO = '" & Replace(PI_BdStruct.LOT_NO, "'", "''") & "', ")
             WP_SB.AppendLine(" SELL_BY_YMD = '" & Replace(PI_BdStruct.SELL_BY_YMD, "'", "''") & "', ")
-            WP_SB.AppendLine(" HIN_NM1 = N'" & DateFormatter.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")
-            WP_SB.AppendLine(" KIKAKU = N'" & DateFormatter.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")
+            WP_SB.AppendLine(" HIN_NM1 = N'" & Com06.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")
+            WP_SB.AppendLine(" KIKAKU = N'" & Com06.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")
             WP_SB.AppendLine(" SOUKO_CD = '" & Replace(PI_BdStruct.SOUKO_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" HIN_SYU_CD = '" & Replace(PI_BdStruct.HIN_SYU_CD, "'", "''") & "', ")
-            WP_SB.AppendLine(" BIKOU = N'" & DateFormatter.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")
-            WP_SB.AppendLine(" BIKOU2 = N'" & DateFormatter.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")
+            WP_SB.AppendLine(" BIKOU = N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")
+            WP_SB.AppendLine(" BIKOU2 = N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")
             WP_SB.AppendLine(" KAZEI_CD = '" & Replace(PI_BdStruct.KAZEI_CD, "'", "''") & "', ")
             WP_SB.AppendLine(" G_TANKA_FL = '" & Replace(PI_BdStruct.G_TANKA_FL, "'", "''") & "', ")
             WP_SB.AppendLine(" IRI_SUR = " & PI_BdStruct.IRI_SUR & ", ")
             WP_SB.AppendLine(" CASE_SUR = " & PI_BdStruct.CASE_SUR & ", ")
             WP_SB.AppendLine(" TANI_JUR = " & PI_BdStruct.TANI_JUR & ", ")
             WP_SB.AppendLine(" SUR = " & PI_BdStruct.SUR & ", ")
-            WP_SB.AppendLine(" TANI_NM = N'" & DateFormatter.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")
+            WP_SB.AppendLine(" TANI_NM = N'" & Com06.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")
             If PI_BdStruct.JUR <= 9999999 Then
                 WP_SB.AppendLine(" JUR = " & PI_BdStruct.JUR & ", ")
             Else
@@ -2137,8 +2137,8 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), WP_RetCnt)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbCrLf & "(入出庫データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])"
                     Exit Function
                 Else
@@ -2189,7 +2189,7 @@ Public Class StockMovementSlips
         Try
             PO_ErrMsg = ""
 
-            Dim WP_RetCom01 As DbDefinitions.Com01Err
+            Dim WP_RetCom01 As Com01Def.Com01Err
             Dim WP_Sql As String
             WP_Sql = ""
             WP_Sql &= "DELETE FROM D42_NYUSYU_BD "
@@ -2202,8 +2202,8 @@ Public Class StockMovementSlips
 
             'Delete発行
             WP_RetCom01 = m_Com01.RunSql(WP_Sql, 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     If PI_MeiSeq <> -1 Then
                         PO_ErrMsg &= vbCrLf & "(入出庫データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_MeiSeq & "])"
@@ -2250,13 +2250,13 @@ Public Class StockMovementSlips
     ''' <remarks></remarks>
     Public Function Insert_DR41_NYUSYU_HD_LOG(ByVal PI_KaisyaCd As String,
                                               ByVal PI_DataNo As Integer,
-                                              ByVal PI_LogKbn As Definitions.genmLogKbn,
+                                              ByVal PI_LogKbn As FKDef.genmLogKbn,
                                               ByVal PI_MntYmd As String,
                                               ByRef PO_ErrMsg As String) As Integer
 
         Const WC_METHOD_NAME As String = "Insert_DR41_NYUSYU_HD_LOG"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
 
         Dim WP_SB As New System.Text.StringBuilder
         Dim WP_RetCnt As Integer
@@ -2328,13 +2328,13 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" NSH.TOTAL_KIN, ")
             WP_SB.AppendLine(" NSH.LINE_CNT, ")
             WP_SB.AppendLine(" 'D51', ")             'MNT_PG_ID
-            WP_SB.AppendLine(" '" & FormatConstants.gstrTanmatuName & "', ")
+            WP_SB.AppendLine(" '" & FK01.gstrTanmatuName & "', ")
             WP_SB.AppendLine(" NSH.TRK_YMD, ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
 
-            If PI_LogKbn = Definitions.genmLogKbn.Delete Then
-                WP_SB.AppendLine(" '" & FormatConstants.gstrInpMan & "', ")
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
+                WP_SB.AppendLine(" '" & FK01.gstrInpMan & "', ")
             Else
                 WP_SB.AppendLine(" NSH.INPMAN, ")
             End If
@@ -2346,11 +2346,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" NSH.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), WP_RetCnt)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.PrKeyErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.PrKeyErr Then
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(入出庫履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])"
                     Exit Function
-                ElseIf WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+                ElseIf WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(入出庫履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])"
                     Exit Function
                 Else
@@ -2385,13 +2385,13 @@ Public Class StockMovementSlips
     ''' <remarks></remarks>
     Public Function Insert_DR42_NYUSYU_BD_LOG_All(ByVal PI_KaisyaCd As String,
                                                   ByVal PI_DataNo As Integer,
-                                                  ByVal PI_LogKbn As Definitions.genmLogKbn,
+                                                  ByVal PI_LogKbn As FKDef.genmLogKbn,
                                                   ByVal PI_MntYmd As String,
                                                   ByRef PO_ErrMsg As String) As Integer
 
         Const WC_METHOD_NAME As String = "Insert_DR42_NYUSYU_BD_LOG_All"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_SB As New System.Text.StringBuilder
         Dim WP_RetCnt As Integer
 
@@ -2477,8 +2477,8 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
 
-            If PI_LogKbn = Definitions.genmLogKbn.Delete Then
-                WP_SB.AppendLine(" '" & FormatConstants.gstrInpMan & "', ")
+            If PI_LogKbn = FKDef.genmLogKbn.Delete Then
+                WP_SB.AppendLine(" '" & FK01.gstrInpMan & "', ")
             Else
                 WP_SB.AppendLine(" NSB.INPMAN, ")
             End If
@@ -2491,11 +2491,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" NSB.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), WP_RetCnt)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.PrKeyErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.PrKeyErr Then
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(入出庫履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                     Exit Function
-                ElseIf WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+                ElseIf WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(入出庫履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])"
                     Exit Function
                 Else
@@ -2545,7 +2545,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "Insert_R31_SOUKO_HIN"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
 
         Dim WP_SB As New System.Text.StringBuilder
 
@@ -2621,7 +2621,7 @@ Public Class StockMovementSlips
 
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS TRK_YMD, ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "' AS MNT_YMD, ")
-            WP_SB.AppendLine(" '" & FormatConstants.gstrInpMan & "' AS INPMAN ")
+            WP_SB.AppendLine(" '" & FK01.gstrInpMan & "' AS INPMAN ")
             WP_SB.AppendLine("FROM ")
             WP_SB.AppendLine(" D41_NYUSYU_HD AS D41 ")
             WP_SB.AppendLine(" INNER JOIN ( ")
@@ -2691,11 +2691,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" C06.SUR_FUGO, C06.ZAIK_FUGO ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.PrKeyErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.PrKeyErr Then
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(倉庫商品累計(通常商品分)　入出庫データNo[" & PI_DataNo & "])"
                     Exit Function
-                ElseIf WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+                ElseIf WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(倉庫商品累計(通常商品分)　入出庫データNo[" & PI_DataNo & "])"
                     Exit Function
                 Else
@@ -2739,7 +2739,7 @@ Public Class StockMovementSlips
         Try
             PO_ErrMsg = ""
 
-            Dim WP_RetCom01 As DbDefinitions.Com01Err
+            Dim WP_RetCom01 As Com01Def.Com01Err
             Dim WP_Sql As String
             WP_Sql = ""
             WP_Sql &= "DELETE FROM R31_SOUKO_HIN "
@@ -2749,8 +2749,8 @@ Public Class StockMovementSlips
             WP_Sql &= " KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             WP_RetCom01 = m_Com01.RunSql(WP_Sql, 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg &= vbCrLf & "(倉庫商品累計　入出庫データNo[" & PI_DataNo & "])"
                     Exit Function
@@ -2792,7 +2792,7 @@ Public Class StockMovementSlips
 
         Const WC_METHOD_NAME As String = "Insert_R33_LOT"
 
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_SB As New System.Text.StringBuilder
 
         Insert_R33_LOT = -255
@@ -2845,10 +2845,10 @@ Public Class StockMovementSlips
             WP_SB.AppendLine("FROM D41_NYUSYU_HD AS H  ")
             WP_SB.AppendLine("INNER JOIN D42_NYUSYU_BD AS B ON ")
             WP_SB.AppendLine("B.DATA_NO = H.DATA_NO AND  ")
-            WP_SB.AppendLine("B.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine("INNER JOIN M52_HIN AS M52 ON ")
             WP_SB.AppendLine("M52.HIN_CD = B.HIN_CD AND  ")
-            WP_SB.AppendLine("M52.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            WP_SB.AppendLine("M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             WP_SB.AppendLine("WHERE  ")
             WP_SB.AppendLine("B.DATA_NO = " & PI_DataNo & " AND  ")
             WP_SB.AppendLine("B.DENKU_CD = '711' AND ")
@@ -2856,11 +2856,11 @@ Public Class StockMovementSlips
             WP_SB.AppendLine("H.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.PrKeyErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.PrKeyErr Then
                     PO_ErrMsg = "他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbCrLf & "(Lot管理ﾃｰﾌﾞﾙ　入出庫データNo[" & PI_DataNo & "])"
                     Exit Function
-                ElseIf WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+                ElseIf WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf & "(Lot管理ﾃｰﾌﾞﾙ　入出庫データNo[" & PI_DataNo & "])"
                     Exit Function
                 Else
@@ -2898,7 +2898,7 @@ Public Class StockMovementSlips
                                     ByRef PO_ErrMsg As String) As Integer
 
         Const WC_METHOD_NAME As String = "Delete_R33_LOT"
-        Dim WP_RetCom01 As DbDefinitions.Com01Err
+        Dim WP_RetCom01 As Com01Def.Com01Err
         Dim WP_SB As New System.Text.StringBuilder
 
         Delete_R33_LOT = -255
@@ -2913,8 +2913,8 @@ Public Class StockMovementSlips
             WP_SB.AppendLine("KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             WP_RetCom01 = m_Com01.RunSql(WP_SB.ToString(), 0)
-            If WP_RetCom01 <> DbDefinitions.Com01Err.Ok Then
-                If WP_RetCom01 = DbDefinitions.Com01Err.LockErr Then
+            If WP_RetCom01 <> Com01Def.Com01Err.Ok Then
+                If WP_RetCom01 = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                     PO_ErrMsg &= vbCrLf & "(Lot管理ﾃｰﾌﾞﾙ　入出庫データNo[" & PI_DataNo & "])"
                     Exit Function
@@ -3235,21 +3235,21 @@ Public Class StockMovementSlips
         '画面用 2024/05/14
         Public DENKU_RM As String                 '伝区略名
         Public HIN_SYU_RM As String               '品種略名
-        Public HIN_SYU_BNR As Definitions.genmHinSyuBnr       '品種分類
+        Public HIN_SYU_BNR As FKDef.genmHinSyuBnr       '品種分類
 
         '商品マスタキャッシュ項目
         Public Hin_JIGYOU_CD As String
-        Public Hin_LOT_FL As Definitions.genmLotFl
+        Public Hin_LOT_FL As FKDef.genmLotFl
         Public Hin_HGEN_TNK_NUKI As Decimal
         Public Hin_ZAIKO_TNK_NUKI As Decimal
         Public Hin_ZAIKO_JUR_TNK_NUKI As Decimal
         Public Hin_TANI_JUR As Decimal
         Public Hin_JUR_TANI_NM As String
         Public Hin_HIRI_SUR As Decimal
-        Public Hin_ZAIKO_YOUHI As Definitions.genmZaikoYouhi
-        Public Hin_GENKA_HOU As Definitions.genmGenkaHou
-        Public Hin_TANA_HOU As Definitions.genmTanaHou
-        Public Hin_KNG_HSU_FL As Definitions.genmKngHsuFl
+        Public Hin_ZAIKO_YOUHI As FKDef.genmZaikoYouhi
+        Public Hin_GENKA_HOU As FKDef.genmGenkaHou
+        Public Hin_TANA_HOU As FKDef.genmTanaHou
+        Public Hin_KNG_HSU_FL As FKDef.genmKngHsuFl
 
 
         '2024/06/15  原単価(履歴用で更新プログラムでは使用できませんので注意して下さい。)
@@ -3313,17 +3313,17 @@ Public Class StockMovementSlips
 
             '商品マスタキャッシュ項目
             Me.Hin_JIGYOU_CD = ""
-            Me.Hin_LOT_FL = Definitions.genmLotFl.Normal
+            Me.Hin_LOT_FL = FKDef.genmLotFl.Normal
             Me.Hin_HGEN_TNK_NUKI = 0
             Me.Hin_ZAIKO_TNK_NUKI = 0
             Me.Hin_ZAIKO_JUR_TNK_NUKI = 0
             Me.Hin_TANI_JUR = 0
             Me.Hin_JUR_TANI_NM = ""
             Me.Hin_HIRI_SUR = 0
-            Me.Hin_ZAIKO_YOUHI = Definitions.genmZaikoYouhi.NotNeed
-            Me.Hin_GENKA_HOU = Definitions.genmGenkaHou.StandardCost
-            Me.Hin_TANA_HOU = Definitions.genmTanaHou.StandardCost
-            Me.Hin_KNG_HSU_FL = Definitions.genmKngHsuFl.Down
+            Me.Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
+            Me.Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
+            Me.Hin_TANA_HOU = FKDef.genmTanaHou.StandardCost
+            Me.Hin_KNG_HSU_FL = FKDef.genmKngHsuFl.Down
 
 
             '2024/06/15  原単価(履歴用で更新プログラムでは使用できませんので注意して下さい。)

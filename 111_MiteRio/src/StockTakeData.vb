@@ -50,7 +50,7 @@ Module StockTakeData
     ''' <param name="PO_ErrMsg">エラーメッセージ用変数</param>
     ''' <returns>0:正常　0以外:異常</returns>
     ''' <remarks></remarks>
-    Public Function GetLastSirTnk(ByVal PI_HinCd As String, ByVal PI_TaxProcFl As Definitions.genmTaxProcFl,
+    Public Function GetLastSirTnk(ByVal PI_HinCd As String, ByVal PI_TaxProcFl As FKDef.genmTaxProcFl,
                                   ByVal PI_Zeirit As Integer, ByVal PI_GTankaFl As String,
                                   ByVal PI_GenkaKjnYmd As String,
                                   ByRef PO_LastSirTnk As Decimal, ByRef PO_ErrMsg As String) As Integer
@@ -58,7 +58,7 @@ Module StockTakeData
         ' Stays -255 unless a step succeeds, so any path that leaves early without setting it
         ' reports failure.
         Dim iRtn As Integer = -255
-        Dim bRtn As DbDefinitions.Com01Err
+        Dim bRtn As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
 
@@ -84,7 +84,7 @@ Module StockTakeData
             strSql = strSql & "SELECT TOP 1 "
             ' Company and item are emitted as constants so the outer LEFT JOIN can match the
             ' single row on them.
-            strSql = strSql & " '" & FormatConstants.gstrKaiCd & "' AS KAISYA_CD, "
+            strSql = strSql & " '" & FK01.gstrKaiCd & "' AS KAISYA_CD, "
             strSql = strSql & " '" & SqlStr(Trim(PI_HinCd)) & "' AS HIN_CD, "
             strSql = strSql & " SB.JUR_HAIFU_TANKA, "
             strSql = strSql & " SB.HAIFU_TANKA "
@@ -106,9 +106,9 @@ Module StockTakeData
             ' A blank cost date puts no upper bound on the slip date, so the newest purchase
             ' overall is used.
             If Trim(PI_GenkaKjnYmd) <> "" Then
-                strSql = strSql & " SH.DEN_YMD <= '" & SqlStr(DateFormatter.Com06_99toDD(PI_GenkaKjnYmd)) & "' AND "
+                strSql = strSql & " SH.DEN_YMD <= '" & SqlStr(Com06.Com06_99toDD(PI_GenkaKjnYmd)) & "' AND "
             End If
-            strSql = strSql & " SH.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' "
+            strSql = strSql & " SH.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             strSql = strSql & "ORDER BY "
             strSql = strSql & " SH.DEN_YMD DESC, SH.DATA_NO DESC, SB.LINE_NO DESC, SB.MEI_SEQ DESC "
             strSql = strSql & ") AS LST_T ON "
@@ -116,12 +116,12 @@ Module StockTakeData
             strSql = strSql & "LST_T.KAISYA_CD=M52.KAISYA_CD "
             strSql = strSql & "WHERE "
             strSql = strSql & "M52.HIN_CD = '" & SqlStr(Trim(PI_HinCd)) & "' AND "
-            strSql = strSql & "M52.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' "
+            strSql = strSql & "M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             ds = New DataSet
-            bRtn = FormatConstants.gcnnMain.ExecuteAdapter(strSql, ds, "")
-            If bRtn <> DbDefinitions.Com01Err.OK Then
+            bRtn = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
+            If bRtn <> Com01Def.Com01Err.OK Then
                 ' Inv is treated as success, and the price stays at the 0 set above.
-                If bRtn = DbDefinitions.Com01Err.Inv Then
+                If bRtn = Com01Def.Com01Err.Inv Then
                     iRtn = 0
                     Exit Try
                 Else
@@ -224,7 +224,7 @@ Module StockTakeData
             End Select
 
             '単価の小数処理
-            dblSitei = CDec(Com07.COM07_RoundDecimal(dblSitei, FormatConstants.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
+            dblSitei = CDec(Com07.COM07_RoundDecimal(dblSitei, FK01.gKetaTANKA_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
             PO_SoukoAvgTnk = dblSitei
 
             iRtn = 0
@@ -258,7 +258,7 @@ Module StockTakeData
                               ByRef PO_ErrMsg As String) As Integer
 
         Dim iRtn As Integer = -255
-        Dim bRtn As DbDefinitions.Com01Err
+        Dim bRtn As Com01Def.Com01Err
         Dim strSql As New StringBuilder
         Dim ds As DataSet = Nothing
 
@@ -278,12 +278,12 @@ Module StockTakeData
             ' A lot is identified by number plus serial within the company, and the serial is
             ' inserted as an unquoted number.
             strSql.AppendLine("R33.LOT_NO = '" & SqlStr(PI_LOTNo) & "' AND R33.LOT_RENBAN = " & PI_LOT_Renba & " AND ")
-            strSql.AppendLine("R33.KAISYA_CD = '" & FormatConstants.gstrKaiCd & "'  ")
+            strSql.AppendLine("R33.KAISYA_CD = '" & FK01.gstrKaiCd & "'  ")
 
             ds = New DataSet
-            bRtn = FormatConstants.gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
-            If bRtn <> DbDefinitions.Com01Err.OK Then
-                If bRtn = DbDefinitions.Com01Err.Inv Then
+            bRtn = FK01.gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
+            If bRtn <> Com01Def.Com01Err.OK Then
+                If bRtn = Com01Def.Com01Err.Inv Then
                     iRtn = 0
                     Exit Try
                 Else
@@ -334,9 +334,9 @@ Module StockTakeData
             strSQL.Length = 0
             ' Rows are scoped by TANID, so other terminals' rows in WD15_TANA are untouched.
             strSQL.AppendLine("DELETE FROM WD15_TANA" &
-                " WHERE KAISYA_CD = '" & FormatConstants.gstrKaiCd & "'" &
-                " AND TANID = '" & FormatConstants.gstrTanmatu & "' ")
-            If FormatConstants.gcnnMain.RunSql(strSQL.ToString, lngCnt) <> DbDefinitions.Com01Err.OK Then
+                " WHERE KAISYA_CD = '" & FK01.gstrKaiCd & "'" &
+                " AND TANID = '" & FK01.gstrTanmatu & "' ")
+            If FK01.gcnnMain.RunSql(strSQL.ToString, lngCnt) <> Com01Def.Com01Err.OK Then
                 PO_ErrMsg = "棚卸ワークの削除に失敗しました"
                 Exit Try
             End If
@@ -352,12 +352,12 @@ Module StockTakeData
             strSQL.AppendLine("  LOT_NO) ") 'D 2011.02.09 倉庫５の場合、LOT_NO がundefined に変数定義したが、解決策としてSELECT文実行するところにLOT_NO を入力追加した。
 
             strSQL.AppendLine("  SELECT  ")
-            strSQL.AppendLine(" '" & FormatConstants.gstrTanmatu & "' AS TANID, ")
+            strSQL.AppendLine(" '" & FK01.gstrTanmatu & "' AS TANID, ")
             ' DATA_FL 0 marks rows built from movements, while FncUpdateWK writes 1 for
             ' entered counts. Only the keys are copied; the summed SUR, JUR and ZEIOFF serve
             ' only the filter below.
             strSQL.AppendLine("  0 AS DATA_FL, ")
-            strSQL.AppendLine(" '" & FormatConstants.gstrKaiCd & "' AS KAISYA_CD, ")
+            strSQL.AppendLine(" '" & FK01.gstrKaiCd & "' AS KAISYA_CD, ")
             strSQL.AppendLine("  A.SOUKO_CD,  ")
             strSQL.AppendLine("  A.HIN_CD,  ")
             strSQL.AppendLine("  A.LOT_RENBAN, ")
@@ -377,15 +377,15 @@ Module StockTakeData
             ' gunyZAIKO_KJN chooses the movement date. HaitYmd uses INOUT_YMD and anything
             ' else uses DEN_YMD. The range runs from gunyZAIKO_KAISI_YMD to the cut-off, both
             ' inclusive, compared as strings.
-            If FormatConstants.gunyZAIKO_KJN = Definitions.genmZaikoKjn.HaitYmd Then
-                strSQL.AppendLine(" R31.INOUT_YMD >= '" & FormatConstants.gunyZAIKO_KAISI_YMD & "' " & " AND ")
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
+                strSQL.AppendLine(" R31.INOUT_YMD >= '" & FK01.gunyZAIKO_KAISI_YMD & "' " & " AND ")
                 strSQL.AppendLine(" R31.INOUT_YMD <= '" & SqlStr(m_Joken.DenYmd) & "' AND ")
             Else
-                strSQL.AppendLine(" R31.DEN_YMD >='" & FormatConstants.gunyZAIKO_KAISI_YMD & "' AND ")
+                strSQL.AppendLine(" R31.DEN_YMD >='" & FK01.gunyZAIKO_KAISI_YMD & "' AND ")
                 strSQL.AppendLine(" R31.DEN_YMD <= '" & SqlStr(m_Joken.DenYmd) & "' AND ")
             End If
             strSQL.AppendLine("  R31.SOUKO_CD ='" & SqlStr(m_Joken.SoukoCd) & "' AND  ")
-            strSQL.AppendLine("  R31.KAISYA_CD ='" & FormatConstants.gstrKaiCd & "'  ")
+            strSQL.AppendLine("  R31.KAISYA_CD ='" & FK01.gstrKaiCd & "'  ")
             ' LOT_NO and LOT_RENBAN are in the grouping so each lot gets its own row.
             strSQL.AppendLine("   GROUP BY   ")
             strSQL.AppendLine("  R31.SOUKO_CD,  ")
@@ -399,7 +399,7 @@ Module StockTakeData
             strSQL.AppendLine("  NOT(A.SUR=0 AND A.JUR =0 AND  A.ZEIOFF = 0) ")
             ' The inserted row count is not checked, so an empty result is still success.
             lngCnt = 0
-            If FormatConstants.gcnnMain.RunSql(strSQL.ToString, lngCnt) <> DbDefinitions.Com01Err.OK Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, lngCnt) <> Com01Def.Com01Err.OK Then
                 PO_ErrMsg = "棚卸ワーク追加に失敗しました"
                 Exit Try
             End If
@@ -454,17 +454,17 @@ Module StockTakeData
             strSQL.AppendLine("  LOT_NO, ")
             strSQL.AppendLine("  LOT_RENBAN ")
             strSQL.AppendLine("  ) VALUES ( ")
-            strSQL.AppendLine("  '" & FormatConstants.gstrTanmatu & "', ")
+            strSQL.AppendLine("  '" & FK01.gstrTanmatu & "', ")
             strSQL.AppendLine("  1, ")
             strSQL.AppendLine("  '" & SqlStr(PI_CalcFl) & "', ") '計算済区分
-            strSQL.AppendLine("  '" & FormatConstants.gstrKaiCd & "', ")
+            strSQL.AppendLine("  '" & FK01.gstrKaiCd & "', ")
             strSQL.AppendLine("  '" & SqlStr(m_Joken.SoukoCd) & "', ")
             strSQL.AppendLine("  '" & SqlStr(PI_HinCd) & "', ")
             strSQL.AppendLine("  " & PI_Sur & ", ")
             strSQL.AppendLine("  " & PI_Jur & ", ")
             strSQL.AppendLine("  '" & SqlStr(PI_LotNo) & "', ")
             strSQL.AppendLine("  " & PI_LotRenban & ") ")
-            If FormatConstants.gcnnMain.RunSql(strSQL.ToString, lngCnt) <> DbDefinitions.Com01Err.OK Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, lngCnt) <> Com01Def.Com01Err.OK Then
                 PO_ErrMsg = "棚卸ワークの更新に失敗しました"
                 Exit Try
             End If
@@ -492,7 +492,7 @@ Module StockTakeData
         ' Totals every work row of this terminal per item and lot. MAX(CALC_FL) keeps the
         ' greatest flag in each group.
         Dim iRtn As Integer = -255
-        Dim bRtn As DbDefinitions.Com01Err
+        Dim bRtn As Com01Def.Com01Err
         Dim strSql As New StringBuilder
         Dim ds As DataSet = Nothing
 
@@ -510,8 +510,8 @@ Module StockTakeData
             strSql.AppendLine(" SUM(TANA_ZEIOFF) AS ZEIOFF ")
             strSql.AppendLine(" FROM WD15_TANA ")
             strSql.AppendLine(" WHERE  ")
-            strSql.AppendLine(" TANID = '" & FormatConstants.gstrTanmatu & "' AND  ")
-            strSql.AppendLine(" KAISYA_CD = '" & FormatConstants.gstrKaiCd & "' ")
+            strSql.AppendLine(" TANID = '" & FK01.gstrTanmatu & "' AND  ")
+            strSql.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSql.AppendLine(" GROUP BY  ")
             strSql.AppendLine(" HIN_CD, ")
             strSql.AppendLine(" LOT_NO, ")
@@ -520,10 +520,10 @@ Module StockTakeData
             strSql.AppendLine(" ORDER BY HIN_CD ")
 
             ds = New DataSet
-            bRtn = FormatConstants.gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
-            If bRtn <> DbDefinitions.Com01Err.OK Then
+            bRtn = FK01.gcnnMain.ExecuteAdapter(strSql.ToString, ds, "")
+            If bRtn <> Com01Def.Com01Err.OK Then
                 ' On Inv, PO_ds is left as the caller passed it and 0 is returned.
-                If bRtn = DbDefinitions.Com01Err.Inv Then
+                If bRtn = Com01Def.Com01Err.Inv Then
                     iRtn = 0
                     Exit Try
                 Else

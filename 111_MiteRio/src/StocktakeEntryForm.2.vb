@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports FormatConstants
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private m_saveSpdWidth As Boolean = True
 

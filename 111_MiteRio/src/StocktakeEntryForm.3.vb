@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     '画面名称
@@ -360,7 +360,7 @@ Partial Public Class StocktakeEntryForm
         Dim ErrMsg As String = ""
 
         Try
-            If m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 ErrMsg = "採番方法が手入力のため、インポートできません"
                 ' Exit Sub inside Try still runs Finally, so this message is shown and the import
                 ' screen never opens when numbering is by manual input.
@@ -445,15 +445,15 @@ Partial Public Class StocktakeEntryForm
                 Then Exit Function
             ' Quantity allows up to seven integer digits, plus or minus 9,999,999, with display
             ' decimals taken from FormatConstants.
-            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_SUR, FormatConstants.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 _
+            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 _
                 Then Exit Function
 
             ' Weight uses the same seven-digit range as quantity, but its display decimals come
             ' from a separate FormatConstants value.
-            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_JUR, FormatConstants.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 _
+            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 _
                 Then Exit Function                                                                        'Add 2015/10/22
 
-            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_TANKA, FormatConstants.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 _
+            If SpdComm.AddNamedStyle_Currency(Spread, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.Yes) <> 0 _
                 Then Exit Function
 
             SpdMakeNamedStyle = 0
@@ -611,7 +611,7 @@ Partial Public Class StocktakeEntryForm
             ls.Clear()
 
             ' 汎用ショートカット設定（項目属性 or 一括設定）
-            CustomControlDefs.SetShortcuts(Me, GcShortcut1, ls.ToArray, False)
+            CtlDef.SetShortcuts(Me, GcShortcut1, ls.ToArray, False)
 
             SetShortcutsAll = 0
 
@@ -634,7 +634,7 @@ Partial Public Class StocktakeEntryForm
             With m_SpdInfo.Fld(fldId.規格)
                 ' This reads the Dan and Retu of the 規格 field, so it has to run after SetSpdInfo
                 ' has filled m_SpdInfo.Fld.
-                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FormatConstants.gstrKIKAKU_TITLE      '企画タイトル
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE      '企画タイトル
             End With
 
             DispSetting_By_DenpyoKinou = 0

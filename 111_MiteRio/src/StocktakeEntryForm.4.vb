@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.Model
 
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '権限
 
@@ -25,7 +25,7 @@ Partial Public Class StocktakeEntryForm
         ' PO_ErrMsg set.
         SkipSetting_By_C11_KOUMOKU = -255
 
-        Dim RtnCode As DbDefinitions.Com01Err
+        Dim RtnCode As Com01Def.Com01Err
         Dim SqlStr As String
         Dim ds As DataSet = Nothing
 
@@ -49,8 +49,8 @@ Partial Public Class StocktakeEntryForm
             ' only when that query returns Inv, so if the user has any rows of their own the blank
             ' rows are never merged in.
             RtnCode = gcnnMain.ExecuteAdapter(SqlStr, ds, "")
-            If RtnCode <> DbDefinitions.Com01Err.Suc Then
-                If RtnCode = DbDefinitions.Com01Err.Inv Then
+            If RtnCode <> Com01Def.Com01Err.Ok Then
+                If RtnCode = Com01Def.Com01Err.Inv Then
                     SqlStr = ""
                     SqlStr = SqlStr & "SELECT"
                     SqlStr = SqlStr & " A.* "
@@ -66,8 +66,8 @@ Partial Public Class StocktakeEntryForm
                     RtnCode = gcnnMain.ExecuteAdapter(SqlStr, ds, "")
                     ' On success the blank-TAN_CD rows fall through to the loop below, the same as
                     ' the user's own rows would.
-                    If RtnCode = DbDefinitions.Com01Err.Suc Then
-                    ElseIf RtnCode = DbDefinitions.Com01Err.Inv Then
+                    If RtnCode = Com01Def.Com01Err.Ok Then
+                    ElseIf RtnCode = Com01Def.Com01Err.Inv Then
                         '該当データなし（正常）
                         SkipSetting_By_C11_KOUMOKU = 0
                         ' Having no skip rows at all is not an error: the method returns 0 and no

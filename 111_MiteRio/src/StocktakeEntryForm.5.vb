@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '-------------------------------------------------------------------------------
     '　エディタコントロール表示
@@ -108,8 +108,8 @@ Partial Public Class StocktakeEntryForm
                                 With txtEditorNum
                                     .orgMinValue = -9999999
                                     .orgMaxValue = 9999999
-                                    Call .SetInputFields(7, FormatConstants.gKetaSUR_SYOSU_DISP, "")
-                                    Call .SetDisplayFields(FormatConstants.gKetaSUR_SYOSU_DISP, ",")
+                                    Call .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
+                                    Call .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                                     .SideButtons(0).Visible = ButtonVisibility.NotShown
                                     .ReadOnly = False
                                 End With
@@ -118,8 +118,8 @@ Partial Public Class StocktakeEntryForm
                                 With txtEditorNum
                                     .orgMinValue = -9999999
                                     .orgMaxValue = 9999999
-                                    Call .SetInputFields(7, FormatConstants.gKetaJUR_SYOSU_DISP, "")
-                                    Call .SetDisplayFields(FormatConstants.gKetaJUR_SYOSU_DISP, ",")
+                                    Call .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
+                                    Call .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
                                     .SideButtons(0).Visible = ButtonVisibility.NotShown
                                     .ReadOnly = False
                                 End With
@@ -460,7 +460,7 @@ Partial Public Class StocktakeEntryForm
         ' Tab is handled here. Shift+Tab is a different keyData and goes to the base class.
         If Mid(Me.ActiveControl.Name, 4, 6) = "Editor" Then
             If keyData = Keys.Tab Then
-                Call FocusHelper.SetFocusToNextControl(Me, Spread, True, True, True)
+                Call Com09.SetFocusToNextControl(Me, Spread, True, True, True)
                 Return True
             Else
                 Return MyBase.ProcessDialogKey(keyData)
@@ -481,7 +481,7 @@ Partial Public Class StocktakeEntryForm
         Try
             ' While a dropdown is open, the keys belong to the dropdown. Nothing is handled, and
             ' the key is returned unhandled.
-            If CustomControlDefs.GetCustomControlIsDroppedDown(sender) = True Then Exit Try
+            If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then Exit Try
 
             Select Case e.KeyCode
                 Case Keys.Enter

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "変数定義"
 
@@ -58,7 +58,7 @@ Partial Public Class StocktakeEntryForm
             With Me.txtDenNo
                 ' With manual numbering the slip number is left blank for the user. Otherwise the
                 ' number from m_Saiban is shown.
-                If m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+                If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                     .Text = ""
                 Else
                     .Text = CStr(m_Saiban.DEN_NO)
@@ -70,20 +70,20 @@ Partial Public Class StocktakeEntryForm
             With Me.txtTanCd
                 ' The warehouse's sales staff code is the default only when the input setting is
                 ' SelDef and that code is not blank. Otherwise the current input user is used.
-                If FormatConstants.gunyINP_TAN_KBN = Definitions.genmInpKbn.SelDef AndAlso _
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpKbn.SelDef AndAlso _
                     Trim(m_Souko.EIG_TNT_CD) <> "" Then
                     .Text = Trim(m_Souko.EIG_TNT_CD)
                 Else
-                    .Text = FormatConstants.gstrInpMan
+                    .Text = FK01.gstrInpMan
                 End If
                 .Modified = False
             End With
             ' 担当者マスタから担当者の読込、名称のセット、抽出項目の退避
-            If MasterLookup.FK02_Search_Tanto(Me.txtTanCd.Text, False, MasterLookup.FK02Siyokbn.SiyoAll, "", "") < 0 Then
+            If FK02.FK02_Search_Tanto(Me.txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                 Exit Try
             End If
             ' 担当者マスタレコード設定
-            Me.m_Tanto = MasterLookup.gusrFK02_Tanto
+            Me.m_Tanto = FK02.gusrFK02_Tanto
             With Me.m_Tanto
                 Me.lblTanRm.Text = .TAN_RM.Trim()
                 Me._businessNameLabel.Text = .JIGYOU_RM
@@ -125,7 +125,7 @@ Partial Public Class StocktakeEntryForm
                     PO_FocusCtl.Focus()
                 Else
                     ' フォーカス先指定がない場合は次の項目にフォーカスを移す(チェックは無し)
-                    FocusHelper.SetFocusToNextControl(Me, _gridPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, _gridPanel, True, True, True)
                 End If
                 PO_FocusCtl = Nothing
             Catch ex As Exception
@@ -178,7 +178,7 @@ Partial Public Class StocktakeEntryForm
                     PO_FocusCtl.Focus()
                 Else
                     ' フォーカス先指定がない場合は次の項目にフォーカスを移す(チェックは無し)
-                    FocusHelper.SetFocusToNextControl(Me, _headerPanel, True, True, True)
+                    Com09.SetFocusToNextControl(Me, _headerPanel, True, True, True)
                 End If
                 PO_FocusCtl = Nothing
             Catch ex As Exception
@@ -261,7 +261,7 @@ Partial Public Class StocktakeEntryForm
             PO_ErrMsg = ""
 
             ' 運用情報の取得
-            FormatConstants.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             '----------------------------------------------------------------
             ' 入力された値で倉庫マスターデータの存在チェックを行う
@@ -272,7 +272,7 @@ Partial Public Class StocktakeEntryForm
                 PO_ErrMsg = "倉庫を入力して下さい。"
                 Exit Try
             End If
-            lngSoukoCount = MasterLookup.FK02_Search_Souko(Me.txtSoukoCd.Text, False, MasterLookup.FK02Siyokbn.SiyoAll, "", -1)
+            lngSoukoCount = FK02.FK02_Search_Souko(Me.txtSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", -1)
             If lngSoukoCount <> 0 Then
                 PO_FocusCtl = Me.txtSoukoCd
                 ' Only code 15 gets a message here. Any other nonzero result still fails the check
@@ -284,7 +284,7 @@ Partial Public Class StocktakeEntryForm
             End If
 
             ' 倉庫マスタのレコードを保持
-            Me.m_Souko = MasterLookup.gusrFK02_Souko
+            Me.m_Souko = FK02.gusrFK02_Souko
             With Me.m_Souko
 
 
@@ -297,7 +297,7 @@ Partial Public Class StocktakeEntryForm
                 txtSoukoCd.Modified = False
 
                 lblSoukoRm.Text = .SOUKO_RM
-                lblZenTanaYmd.Text = DateFormatter.ToYMDFormat(GetZenTanaYmd(Me.m_Souko.SOUKO_CD), DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                lblZenTanaYmd.Text = Com06.ToYMDFormat(GetZenTanaYmd(Me.m_Souko.SOUKO_CD), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             End With
 
 
@@ -310,15 +310,15 @@ Partial Public Class StocktakeEntryForm
                 Exit Try
             Else
                 ' 入力最小年月日のチェック（棚卸日） 
-                If Trim(FormatConstants.gunyINP_MIN_YMD) <> "" AndAlso FormatConstants.gunyINP_MIN_YMD > txtDenYmd.Text Then
+                If Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso FK01.gunyINP_MIN_YMD > txtDenYmd.Text Then
                     PO_FocusCtl = Me.txtDenYmd
-                    PO_ErrMsg = "棚卸日には、入力可能年月日自(" & DateFormatter.ToYMDFormat(FormatConstants.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "棚卸日には、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Try
                 End If
                 ' 入力最大年月日のチェック（棚卸日） 
-                If Trim(FormatConstants.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd.Text > FormatConstants.gunyINP_MAX_YMD Then
+                If Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd.Text > FK01.gunyINP_MAX_YMD Then
                     PO_FocusCtl = Me.txtDenYmd
-                    PO_ErrMsg = "棚卸日には、入力可能年月日至(" & DateFormatter.ToYMDFormat(FormatConstants.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "棚卸日には、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Try
                 End If
                 ' 棚卸日 >= 前回棚卸日でない場合はエラー
@@ -329,7 +329,7 @@ Partial Public Class StocktakeEntryForm
                 End If
             End If
 
-            intRtn = FormatConstants.FK01_CalcKessanYmd(txtDenYmd.Text, strKessanYmd)
+            intRtn = FK01.FK01_CalcKessanYmd(txtDenYmd.Text, strKessanYmd)
             If intRtn <> 0 Then
                 ' エラーの場合、フォーカスセット
                 PO_FocusCtl = Me.txtDenYmd
@@ -343,7 +343,7 @@ Partial Public Class StocktakeEntryForm
             End If
 
             ' 棚卸日と決算期の日を比較する
-            If Mid(DateFormatter.Com06_DDto99(Me.txtDenYmd.Text), 7, 2) <> Mid(DateFormatter.Com06_DDto99(strKessanYmd), 7, 2) Then
+            If Mid(Com06.Com06_DDto99(Me.txtDenYmd.Text), 7, 2) <> Mid(Com06.Com06_DDto99(strKessanYmd), 7, 2) Then
                 intRtn = MessageBox.Show("棚卸日が決算日の日と異なりますが、このまま続行しますか？", C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                 If intRtn <> DialogResult.Yes Then
                     PO_FocusCtl = Me.txtDenYmd
@@ -390,7 +390,7 @@ Partial Public Class StocktakeEntryForm
         Dim strRtn As String = ""
         Dim strErrMsg As String = ""
 
-        Dim intRtn As DbDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim swSet As DataSet = Nothing
         Try
@@ -406,15 +406,15 @@ Partial Public Class StocktakeEntryForm
             strSQL = strSQL & " NSH.DENKU_CD = '713' AND "
             ' Single quotes are doubled so the codes stay inside the SQL string literal.
             strSQL = strSQL & " NSH.SYUSOUKO_CD = '" & Replace(Trim(PI_SoukoCd), "'", "''") & "' AND "
-            strSQL = strSQL & " NSH.KAISYA_CD = '" & Replace(FormatConstants.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " NSH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             swSet = New DataSet
             ' SQL実行
-            intRtn = FormatConstants.gcnnMain.ExecuteAdapter(strSQL, swSet, "")
-            If intRtn <> DbDefinitions.Com01Err.Suc Then
+            intRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, swSet, "")
+            If intRtn <> Com01Def.Com01Err.Ok Then
                 ' Inv returns an empty date without a message. Any other failure shows a message
                 ' and also returns an empty date.
-                If intRtn = DbDefinitions.Com01Err.Inv Then
+                If intRtn = Com01Def.Com01Err.Inv Then
                     Exit Try
                 Else
                     strErrMsg = "前回棚卸日の取得に失敗しました。" & vbCrLf & _
@@ -450,7 +450,7 @@ Partial Public Class StocktakeEntryForm
     ''' rebuilt from scratch on every call.
     ''' </summary>
     Private Function GetMeisaiData(ByRef PO_ErrMsg As String) As Integer
-        Dim intRtn As DbDefinitions.Com01Err
+        Dim intRtn As Com01Def.Com01Err
         Dim strSQL As String
         Dim swSet As DataSet = Nothing
         Dim stM As typMeisai
@@ -470,9 +470,9 @@ Partial Public Class StocktakeEntryForm
             ' SQL実行
 
             swSet = New DataSet
-            intRtn = FormatConstants.gcnnMain.ExecuteAdapter(strSQL, swSet, "")
-            If intRtn <> DbDefinitions.Com01Err.Suc Then
-                If intRtn = DbDefinitions.Com01Err.Inv Then
+            intRtn = FK01.gcnnMain.ExecuteAdapter(strSQL, swSet, "")
+            If intRtn <> Com01Def.Com01Err.Ok Then
+                If intRtn = Com01Def.Com01Err.Inv Then
                     ' Inv means the query matched no rows. The result is 15 with a no-data
                     ' message, which the caller shows as a normal error.
                     GetMeisaiData = 15
@@ -522,11 +522,11 @@ Partial Public Class StocktakeEntryForm
                     stM.GAP_JUR = 0
 
                     Select Case CInt(.Rows(j).Item("GENKA_HOU"))
-                        Case Definitions.genmGenkaHou.LastSir
+                        Case FKDef.genmGenkaHou.LastSir
                             stM.GENKA_HOU_NM = "最終仕入"
-                        Case Definitions.genmGenkaHou.SoukoMovingAvg
+                        Case FKDef.genmGenkaHou.SoukoMovingAvg
                             stM.GENKA_HOU_NM = "倉移動平均"
-                        Case Definitions.genmGenkaHou.MonthAvg
+                        Case FKDef.genmGenkaHou.MonthAvg
                             stM.GENKA_HOU_NM = "月別総平均"
                         ' Any costing method not listed above is labelled as standard cost.
                         Case Else
@@ -551,8 +551,8 @@ Partial Public Class StocktakeEntryForm
                     stM.Hin_TANI_JUR = CDec(.Rows(j).Item("TANI_JUR"))
                     stM.Hin_HIRI_SUR = CDec(.Rows(j).Item("HIRI_SUR"))
 
-                    stM.Hin_GENKA_HOU = CType(.Rows(j).Item("GENKA_HOU"), Definitions.genmGenkaHou)
-                    stM.Hin_KNG_HSU_FL = CType(.Rows(j).Item("KNG_HSU_FL"), Definitions.genmKngHsuFl)
+                    stM.Hin_GENKA_HOU = CType(.Rows(j).Item("GENKA_HOU"), FKDef.genmGenkaHou)
+                    stM.Hin_KNG_HSU_FL = CType(.Rows(j).Item("KNG_HSU_FL"), FKDef.genmKngHsuFl)
                     stM.Hin_G_TANKA_FL = CStr(.Rows(j).Item("G_TANKA_FL"))
 
                     stM.R31_RUIKEI_ZEIOFF = CDec(.Rows(j).Item("RUIKEI_ZEIOFF"))

@@ -5,7 +5,7 @@ Imports MiteRio.LornefenComF2
 Imports MiteRio.SpdComm2
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region
@@ -105,7 +105,7 @@ Partial Public Class StocktakeEntryForm
         ' The row with an empty DEN_BNR_CD and DATA_NO 0 is added to the dated totals of the
         ' second branch by the outer SUM.
         strSQL.AppendLine("　DEN_BNR_CD ='' AND DATA_NO  =0 AND  ")    '//日付指定が未入力・・・現在の在庫と言う意味
-        strSQL.AppendLine("　KAISYA_CD ='" & SqlEscape(FormatConstants.gstrKaiCd) & "' ")
+        strSQL.AppendLine("　KAISYA_CD ='" & SqlEscape(FK01.gstrKaiCd) & "' ")
 
         '----------------------------------------------
         '棚卸を行う日より先の日までの入出庫の全集計
@@ -130,18 +130,18 @@ Partial Public Class StocktakeEntryForm
         strSQL.AppendLine("　SOUKO_CD = '" & SqlEscape(Trim(Me.txtSoukoCd.Text)) & "' AND  ")
 
         'データ入力モードが月別（日付）処理の場合
-        If FormatConstants.gunyZAIKO_KJN = Definitions.genmZaikoKjn.HaitYmd Then
+        If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
             ' Only movements after the stock start date, up to and including the entered date, are
             ' summed. The lower bound is exclusive and the upper inclusive. gunyZAIKO_KJN decides
             ' which date column is compared.
-            strSQL.AppendLine("　INOUT_YMD > '" & SqlEscape(FormatConstants.gunyZAIKO_KAISI_YMD) & "' AND  ")
+            strSQL.AppendLine("　INOUT_YMD > '" & SqlEscape(FK01.gunyZAIKO_KAISI_YMD) & "' AND  ")
             strSQL.AppendLine("　INOUT_YMD <= '" & SqlEscape(Me.txtDenYmd.Text) & "' AND  ")
         Else
-            strSQL.AppendLine("　DEN_YMD > '" & SqlEscape(FormatConstants.gunyZAIKO_KAISI_YMD) & "' AND  ")
+            strSQL.AppendLine("　DEN_YMD > '" & SqlEscape(FK01.gunyZAIKO_KAISI_YMD) & "' AND  ")
             strSQL.AppendLine("　DEN_YMD <= '" & SqlEscape(Me.txtDenYmd.Text) & "' AND  ")
         End If
 
-        strSQL.AppendLine("　KAISYA_CD ='" & SqlEscape(FormatConstants.gstrKaiCd) & "' ")
+        strSQL.AppendLine("　KAISYA_CD ='" & SqlEscape(FK01.gstrKaiCd) & "' ")
 
         ' The GROUP BY columns must match the non-aggregated columns selected above, including
         ' LOT_NO and LOT_RENBAN in lot mode. The lot columns start with a comma because HIN_CD
@@ -179,7 +179,7 @@ Partial Public Class StocktakeEntryForm
         If Me.LotRadio.Checked Then
             strSQL.AppendLine(" LEFT JOIN R33_LOT AS P ON ")
             strSQL.AppendLine(" P.LOT_RENBAN = Z.LOT_RENBAN AND ")
-            strSQL.AppendLine(" P.KAISYA_CD = '" & SqlEscape(FormatConstants.gstrKaiCd) & "' ")
+            strSQL.AppendLine(" P.KAISYA_CD = '" & SqlEscape(FK01.gstrKaiCd) & "' ")
         End If
 
 
@@ -216,7 +216,7 @@ Partial Public Class StocktakeEntryForm
             strSQL.AppendLine("　M52.LOT_FL = " & CInt(Com07.Com07_LotFl.UseNo) & " AND  ") 'ロットフラグ(ロット管理を行わない)
         End If
 
-        strSQL.AppendLine("　M52.KAISYA_CD = '" & SqlEscape(FormatConstants.gstrKaiCd) & "' ")
+        strSQL.AppendLine("　M52.KAISYA_CD = '" & SqlEscape(FK01.gstrKaiCd) & "' ")
 
         'ロット情報を表示する場合
         If Me.LotRadio.Checked Then
@@ -647,7 +647,7 @@ Partial Public Class StocktakeEntryForm
 
             ' Weight is quantity times unit weight, rounded to gKetaJUR_SYOSU_CALC decimals with
             ' RoundKbn.UpDown. For example, 8 × 2.5 gives 20.
-            Jur = CDec(Com07.COM07_RoundDecimal(PI_Sur * PI_TaniJur, FormatConstants.gKetaJUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
+            Jur = CDec(Com07.COM07_RoundDecimal(PI_Sur * PI_TaniJur, FK01.gKetaJUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False))
 
             ' Results beyond ±9,999,999 are treated as errors; the bounds themselves are allowed.
             If -9999999 > Jur OrElse Jur > 9999999 Then BoolCalcErr = True

@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class StocktakeEntryForm           '棚卸入力
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "ローカル変数(画面の状態に関する変数など)"
 
@@ -37,7 +37,7 @@ Partial Public Class StocktakeEntryForm           '棚卸入力
             ' Blocks a second save while this one or its background write is running.
             Me.Enabled = False
 
-            FormatConstants.FK01_WriteOpeLog("更新", _
+            FK01.FK01_WriteOpeLog("更新", _
                                     "棚卸日: " & txtDenYmd.Text & _
                                     ", 倉庫コード: " & txtSoukoCd.Text)
 
@@ -166,26 +166,26 @@ Partial Public Class StocktakeEntryForm           '棚卸入力
             PO_ErrCol = -1
             PO_ErrMsg = ""
 
-            FormatConstants.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             ' The limits are compared as strings, so this holds only while both sides use the same
             ' fixed-width year-month-day digits. An empty limit skips the check.
-            If Trim(FormatConstants.gunyINP_MIN_YMD) <> "" AndAlso FormatConstants.gunyINP_MIN_YMD > txtDenYmd.Text Then
+            If Trim(FK01.gunyINP_MIN_YMD) <> "" AndAlso FK01.gunyINP_MIN_YMD > txtDenYmd.Text Then
                 PO_FocusCtl = Me.txtDenYmd
-                PO_ErrMsg = "棚卸日には、入力可能年月日自(" & DateFormatter.ToYMDFormat(FormatConstants.gunyINP_MIN_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & _
+                PO_ErrMsg = "棚卸日には、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & _
                             ")以降の日付のみ入力可能です。"
                 GoTo ErrCheck_Exit
             End If
-            If Trim(FormatConstants.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd.Text > FormatConstants.gunyINP_MAX_YMD Then
+            If Trim(FK01.gunyINP_MAX_YMD) <> "" AndAlso txtDenYmd.Text > FK01.gunyINP_MAX_YMD Then
                 PO_FocusCtl = Me.txtDenYmd
-                PO_ErrMsg = "棚卸日には、入力可能年月日至(" & DateFormatter.ToYMDFormat(FormatConstants.gunyINP_MAX_YMD, DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD) & _
+                PO_ErrMsg = "棚卸日には、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & _
                             ")以下の日付のみ入力可能です。"
                 GoTo ErrCheck_Exit
             End If
 
             '   伝票Noが入力制の場合の入力チェック
             If m_Mode = MyMode.AddDetail AndAlso _
-               m_Saiban.SAIBANHOU = Definitions.genmSaibanHou.Nyuryoku Then
+               m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 If txtDenNo.Text = "" Then
                     PO_FocusCtl = Me.txtDenNo
                     PO_ErrMsg = "伝票Noを入力して下さい。"
@@ -263,8 +263,8 @@ ErrCheck_Exit:
                 .KAISYA_CD = gstrKaiCd
                 '   伝票データ
                 .DATA_NO = 0                                        'データNo
-                FormatConstants.FK01_CalcKessanYmd(Me.txtDenYmd.Text, .SETL_YMD)   '決算年月日
-                FormatConstants.FK01_CalcMonSimYmd(Me.txtDenYmd.Text, .MON_SIMYMD) '月締め年月日
+                FK01.FK01_CalcKessanYmd(Me.txtDenYmd.Text, .SETL_YMD)   '決算年月日
+                FK01.FK01_CalcMonSimYmd(Me.txtDenYmd.Text, .MON_SIMYMD) '月締め年月日
                 .DEN_YMD = Me.txtDenYmd.Text                        '伝票年月日
                 .OUT_YMD = Me.txtDenYmd.Text                        '出庫年月日
                 .IN_YMD = ""                                        '入庫年月日
@@ -429,7 +429,7 @@ ErrCheck_Exit:
                             wNskMeisai.TANKA = wNskMeisai.KIN / wNskMeisai.SUR
                         End If
 
-                        wNskMeisai.TANKA = Com07.COM07_RoundDecimal(wNskMeisai.TANKA, FormatConstants.gKetaTANKA_SYOSU_CALC, _
+                        wNskMeisai.TANKA = Com07.COM07_RoundDecimal(wNskMeisai.TANKA, FK01.gKetaTANKA_SYOSU_CALC, _
                                                                     CType(m_Meisai(i).Hin_KNG_HSU_FL, Com07.Com07_RoundKbn), False)
 
                         '   ｸ゛ﾚｰｽ'５'対応
@@ -442,7 +442,7 @@ ErrCheck_Exit:
                             wNskMeisai.TANKA_JUR = wNskMeisai.KIN / wNskMeisai.JUR
                         End If
 
-                        wNskMeisai.TANKA_JUR = Com07.COM07_RoundDecimal(wNskMeisai.TANKA_JUR, FormatConstants.gKetaTANKA_SYOSU_CALC, _
+                        wNskMeisai.TANKA_JUR = Com07.COM07_RoundDecimal(wNskMeisai.TANKA_JUR, FK01.gKetaTANKA_SYOSU_CALC, _
                                                                         CType(m_Meisai(i).Hin_KNG_HSU_FL, Com07.Com07_RoundKbn), False)
                     End If
                     wNskMeisai.INPMAN = gstrInpMan
@@ -586,7 +586,7 @@ MakeBdList_Exit:
         Try
             PO_ErrMsg = ""
             Do
-                intRtn = FormatConstants.FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
+                intRtn = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
                 If intRtn = STC_OK Then
                     RtnCode = STC_OK
                     Exit Do
@@ -597,7 +597,7 @@ MakeBdList_Exit:
 
                 ' Brings the target window to the front before asking the user to close it. OK
                 ' checks again.
-                If FormatConstants.FK01_FncToTopGamen(hWnd, PO_ErrMsg) < 0 Then Exit Do
+                If FK01.FK01_FncToTopGamen(hWnd, PO_ErrMsg) < 0 Then Exit Do
 
                 If MessageBox.Show(PI_TargetPgNm & "画面は表示中です。" & PI_TargetPgNm & "画面を閉じてからOKボタンをクリックしてください。" & vbNewLine & _
                                    PI_SyoriNm & "をしない場合は「キャンセル」をクリックしてください", _
@@ -672,7 +672,7 @@ MakeBdList_Exit:
                 m_BgKick.IsKickOk = False
                 m_BgKick.IsEntryOk = False
                 ' Its error is added to the kick messages shown later, not shown right away.
-                FormatConstants.FK01_FncClear_PGID(m_BgKick.TagerPdId, strErrMsg)
+                FK01.FK01_FncClear_PGID(m_BgKick.TagerPdId, strErrMsg)
                 If strErrMsg <> "" Then
                     If m_BgKick.ErrMsg <> "" Then m_BgKick.ErrMsg += vbNewLine & vbNewLine
                     m_BgKick.ErrMsg += strErrMsg
@@ -723,7 +723,7 @@ MakeBdList_Exit:
                                 m_sTanaYmd_Def = txtDenYmd.Text
                                 lblZenTanaYmd.Text = txtDenYmd.DisplayText
                                 With m_Saiban
-                                    If .SAIBANHOU <> Definitions.genmSaibanHou.Nyuryoku Then
+                                    If .SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                                         .DEN_NO += 1
                                     End If
                                 End With
@@ -739,7 +739,7 @@ MakeBdList_Exit:
         Finally
             ' Restoring the window runs whether the above succeeded or not, so the form is never
             ' left disabled or hidden.
-            FormatConstants.FK01_FncToTopGamen(Me.Handle, "")
+            FK01.FK01_FncToTopGamen(Me.Handle, "")
             MyBase.Show()
             Me.Enabled = True
 

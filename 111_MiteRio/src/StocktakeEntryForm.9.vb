@@ -4,7 +4,7 @@ Option Strict On
 Imports System.Threading
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 
@@ -25,7 +25,7 @@ Partial Public Class StocktakeEntryForm
     Private Sub SetMyTitleMenu()
         Dim strMsg As String = ""
         Try
-            Call FormatConstants.FK01_SetTitleMenu(titleMenu) '共通設定
+            Call FK01.FK01_SetTitleMenu(titleMenu) '共通設定
 
             Dim titleMenu_hoka As New ToolStripMenuItem
             titleMenu_hoka.Text = "その他(&O)"
@@ -86,7 +86,7 @@ Partial Public Class StocktakeEntryForm
             If mnuItem.Tag IsNot Nothing Then
                 '---実行系はPgID入りがはいっているようになったので、その値でタスク生成
                 Me.Cursor = Cursors.WaitCursor
-                Call FormatConstants.FK01_OpenPg(CType(mnuItem.Tag, String))
+                Call FK01.FK01_OpenPg(CType(mnuItem.Tag, String))
                 ' This blocks the UI thread for one second, which keeps the wait cursor visible
                 ' while the program starts.
                 Thread.Sleep(1000)
@@ -187,7 +187,7 @@ Partial Public Class StocktakeEntryForm
 #Region "設定情報読込み処理"
     Private Sub ReadUnyo_Settei()
         Dim strMsg As String = ""
-        Dim strUnyo As New List(Of FormatConstants.gtypUnyoInfo)
+        Dim strUnyo As New List(Of FK01.gtypUnyoInfo)
         Try
             With g_Settei
                 ' Any error text from the lookup goes into strMsg and is shown in Finally. An

@@ -1,5 +1,5 @@
 Partial Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
     'Windows フォーム デザイナを使用して変更できます。  
@@ -303,7 +303,7 @@ Partial Class StocktakeEntryForm
         Me.txtHinBnrCd.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd.orgNeedValidCheck = True
         Me.txtHinBnrCd.orgNeedZaikoYou = False
-        Me.txtHinBnrCd.orgSiyoFlg = MasterLookup.FK02Siyokbn.SiyoAll
+        Me.txtHinBnrCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd.TabIndex = 3
@@ -358,7 +358,7 @@ Partial Class StocktakeEntryForm
         Me.txtHinCd_To.orgNeedKeyDownSansyo = True
         Me.txtHinCd_To.orgNeedValidCheck = True
         Me.txtHinCd_To.orgNeedZaikoYou = False
-        Me.txtHinCd_To.orgSiyoFlg = MasterLookup.FK02Siyokbn.SiyoAll
+        Me.txtHinCd_To.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd_To.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_To.Size = New System.Drawing.Size(125, 19)
         Me.txtHinCd_To.TabIndex = 5
@@ -400,7 +400,7 @@ Partial Class StocktakeEntryForm
         Me.txtHinCd_Fr.orgNeedKeyDownSansyo = True
         Me.txtHinCd_Fr.orgNeedValidCheck = True
         Me.txtHinCd_Fr.orgNeedZaikoYou = False
-        Me.txtHinCd_Fr.orgSiyoFlg = MasterLookup.FK02Siyokbn.SiyoAll
+        Me.txtHinCd_Fr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd_Fr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_Fr.Size = New System.Drawing.Size(125, 19)
         Me.txtHinCd_Fr.TabIndex = 4

@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -111,13 +111,13 @@ Partial Public Class StocktakeEntryForm
     Private m_NskNew As StockMovementSlips.MovementHeader
 
     ''' <summary>採番番号取得用</summary>
-    Private m_Saiban As FormatConstants.typSaiban
+    Private m_Saiban As FK01.typSaiban
 
     ''' <summary>入力時の倉庫レコード（選択・ロックされたもの）</summary>
-    Private m_Souko As MasterLookup.gtypSouko_Rec
+    Private m_Souko As FK02.gtypSouko_Rec
 
     ''' <summary>入力時の担当レコード（選択・ロックされたもの）</summary>
-    Private m_Tanto As MasterLookup.gtypTanto_Rec
+    Private m_Tanto As FK02.gtypTanto_Rec
 
     ''' <summary>伝区コード/部分名称の配列</summary>
     Private m_DenkuNskAll() As FK07.gtypFK07Denku

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class StocktakeEntryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '納品先省略マスタ起動時初期事業所
 
@@ -25,7 +25,7 @@ Partial Public Class StocktakeEntryForm
 
         Try
             '画面アクティブ
-            iRet = FK01_UpdateActivePG(FormatConstants.gstrPgID, Me.Handle, sMsg)
+            iRet = FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, sMsg)
             ' Only a negative result aborts here, while the other checks abort on any non-zero
             ' result.
             If iRet < 0 Then Exit Try
@@ -68,14 +68,14 @@ Partial Public Class StocktakeEntryForm
             m_GamenKyoka.Initialize()
 
             '初期事業所
-            If gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 ' Otherwise the field stays Nothing. It is passed only to the interactive lookups,
                 ' while the Validating searches pass "".
                 m_sKnskInitJigyouCd = gstrInpJigyou
             End If
 
             '採番
-            iRet = FormatConstants.FK01_GetSaiban(False, "7", m_sTanaYmd_Def, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, sMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
+            iRet = FK01.FK01_GetSaiban(False, "7", m_sTanaYmd_Def, m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO, sMsg, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
             If iRet <> 0 Then Exit Try
 
             '票
@@ -266,7 +266,7 @@ Partial Public Class StocktakeEntryForm
             '--- PGパスチェック画面管理処理(コントロールパネルから起動されていれば終了) ---
             If m_Yobidasimoto_Handle <> 0 Then
                 Dim pY As IntPtr = New System.IntPtr(m_Yobidasimoto_Handle)
-                iRet = FormatConstants.FK01_FncToTopGamenEx(pY, "")
+                iRet = FK01.FK01_FncToTopGamenEx(pY, "")
             End If
         Catch ex As Exception
         End Try
@@ -404,7 +404,7 @@ Partial Public Class StocktakeEntryForm
               , radLotFl_Lot.KeyDown
 
         ' While a drop-down is open the keys belong to it, so Enter must not move focus.
-        If CustomControlDefs.GetCustomControlIsDroppedDown(sender) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then Exit Sub
 
         Select Case e.KeyCode
 
@@ -494,7 +494,7 @@ Partial Public Class StocktakeEntryForm
     Private Sub cboUnEditableFirstBlank_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
         Handles cboEditor_Hinsyu.KeyDown
 
-        If CustomControlDefs.GetCustomControlIsDroppedDown(sender) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then Exit Sub
 
         Select Case e.KeyCode
             Case Keys.Back, Keys.Delete
@@ -537,8 +537,8 @@ Partial Public Class StocktakeEntryForm
                     Call txtSoukoCd_Validating(sender, Nothing)
                     If Trim(txtSoukoCd.Text) = "" Then
                         e.Handled = True
-                        If FK02_Search_Souko(Me.txtSoukoCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, -1) = 0 Then
-                            m_Souko = MasterLookup.gusrFK02_Souko
+                        If FK02_Search_Souko(Me.txtSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, -1) = 0 Then
+                            m_Souko = FK02.gusrFK02_Souko
                             With m_Souko
                                 ' Modified is reset so the next Validating does not search the
                                 ' same code again.
@@ -546,7 +546,7 @@ Partial Public Class StocktakeEntryForm
                                 Me.lblSoukoRm.Text = .SOUKO_RM
                                 ' The previous stocktake date is fetched again every time a
                                 ' warehouse is chosen.
-                                Me.lblZenTanaYmd.Text = DateFormatter.ToYMDFormat(GetZenTanaYmd(m_Souko.SOUKO_CD), DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                                Me.lblZenTanaYmd.Text = Com06.ToYMDFormat(GetZenTanaYmd(m_Souko.SOUKO_CD), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                             End With
                         End If
                     End If
@@ -569,15 +569,15 @@ Partial Public Class StocktakeEntryForm
                 e.Handled = True
 
                 ' On a non-zero result the current code, name and previous date stay as they are.
-                If FK02_Search_Souko(Me.txtSoukoCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, -1) <> 0 Then
+                If FK02_Search_Souko(Me.txtSoukoCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, -1) <> 0 Then
                     Exit Sub    '処理終了（空欄にして終了も含む）
                 End If
 
-                m_Souko = MasterLookup.gusrFK02_Souko
+                m_Souko = FK02.gusrFK02_Souko
                 With m_Souko
                     Me.txtSoukoCd.Text = .SOUKO_CD : Me.txtSoukoCd.Modified = False
                     Me.lblSoukoRm.Text = .SOUKO_RM
-                    Me.lblZenTanaYmd.Text = DateFormatter.ToYMDFormat(GetZenTanaYmd(m_Souko.SOUKO_CD), DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                    Me.lblZenTanaYmd.Text = Com06.ToYMDFormat(GetZenTanaYmd(m_Souko.SOUKO_CD), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                 End With
 
         End Select
@@ -601,12 +601,12 @@ Partial Public Class StocktakeEntryForm
         If Me.txtSoukoCd.Modified = True Then
 
             If Me.txtSoukoCd.Text <> "" Then
-                If FK02_Search_Souko(Me.txtSoukoCd.Text, False, MasterLookup.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
-                    m_Souko = MasterLookup.gusrFK02_Souko
+                If FK02_Search_Souko(Me.txtSoukoCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", -1) = 0 Then
+                    m_Souko = FK02.gusrFK02_Souko
                     With m_Souko
                         Me.txtSoukoCd.Text = .SOUKO_CD
                         Me.lblSoukoRm.Text = .SOUKO_RM
-                        Me.lblZenTanaYmd.Text = DateFormatter.ToYMDFormat(GetZenTanaYmd(m_Souko.SOUKO_CD), DateFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        Me.lblZenTanaYmd.Text = Com06.ToYMDFormat(GetZenTanaYmd(m_Souko.SOUKO_CD), Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End With
                 Else
                     Me.txtSoukoCd.Text = "" : m_Souko.Initialize() : Me.lblSoukoRm.Text = "" : Me.lblZenTanaYmd.Text = ""
@@ -675,8 +675,8 @@ Partial Public Class StocktakeEntryForm
                 If Me.txtTanCd.ReadOnly Then Exit Sub       '「検索ボタンで検索」ができない状態なら抜ける
 
                 e.Handled = True
-                If FK02_Search_Tanto(Me.txtTanCd.Text, True, MasterLookup.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = 0 Then
-                    m_Tanto = MasterLookup.gusrFK02_Tanto
+                If FK02_Search_Tanto(Me.txtTanCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = 0 Then
+                    m_Tanto = FK02.gusrFK02_Tanto
                     With m_Tanto
                         Me.txtTanCd.Text = .TAN_CD : Me.txtTanCd.Modified = False
                         Me.lblTanRm.Text = .TAN_RM
@@ -708,8 +708,8 @@ Partial Public Class StocktakeEntryForm
         ' labels.
         If Me.txtTanCd.Modified = True Then
             If Me.txtTanCd.Text <> "" Then
-                If FK02_Search_Tanto(Me.txtTanCd.Text, False, MasterLookup.FK02Siyokbn.SiyoOn, "", "") = 0 Then
-                    m_Tanto = MasterLookup.gusrFK02_Tanto
+                If FK02_Search_Tanto(Me.txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "") = 0 Then
+                    m_Tanto = FK02.gusrFK02_Tanto
                     With m_Tanto
                         Me.txtTanCd.Text = .TAN_CD
                         Me.lblTanRm.Text = .TAN_RM
@@ -753,7 +753,7 @@ Partial Public Class StocktakeEntryForm
                 If FK02_Search_Tekiyou(Me.txtTekiCd.Text, True) = 0 Then
                     ' The chosen record is read straight from the shared lookup result; unlike
                     ' m_Souko and m_Tanto, no member holds it.
-                    With MasterLookup.gusrFK02_Tekiyou
+                    With FK02.gusrFK02_Tekiyou
                         Me.txtTekiCd.Text = .TEKI_CD : Me.txtTekiCd.Modified = False
                         Me.txtTekiNm1.Text = .TEKI_NM1
                         Me.txtTekiNm2.Text = .TEKI_NM2
@@ -782,7 +782,7 @@ Partial Public Class StocktakeEntryForm
             ' are; only an unknown code clears all three.
             If Me.txtTekiCd.Text <> "" Then
                 If FK02_Search_Tekiyou(Me.txtTekiCd.Text, False) = 0 Then
-                    With MasterLookup.gusrFK02_Tekiyou
+                    With FK02.gusrFK02_Tekiyou
                         Me.txtTekiCd.Text = .TEKI_CD
                         Me.txtTekiNm1.Text = .TEKI_NM1
                         Me.txtTekiNm2.Text = .TEKI_NM2
@@ -859,7 +859,7 @@ Partial Public Class StocktakeEntryForm
               , cboEditor_Hinsyu.KeyDown
 
 
-        If CustomControlDefs.GetCustomControlIsDroppedDown(sender) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then Exit Sub
         ' This skips keys another handler on the same control already handled, such as Back and
         ' Delete on cboEditor_Hinsyu.
         If e.Handled = True Then Exit Sub

@@ -26,11 +26,11 @@ Module MDL_Main
                 blnOwned = True
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
-                AppGlobals.gstrPgID = C_PG_ID
-                If AppGlobals.FK01_Initialize(True, strErrMsg) <> 0 Then
+                FK01.gstrPgID = C_PG_ID
+                If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                     Exit Sub
                 End If
-                AppGlobals.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
                 Dim frm As New ProductionInputForm()
                 ' A form whose DialogResult is already Abort after construction is only disposed,
                 ' never run.
@@ -39,7 +39,7 @@ Module MDL_Main
                 Else
                     frm.Dispose()
                 End If
-                AppGlobals.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
         Catch ex As Exception
             ' Frame 0 of a new trace is Main itself, so the message names this method, not the one

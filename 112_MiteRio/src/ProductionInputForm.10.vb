@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub CellUpdateFromEditor(Optional ByVal PI_NewFocusCtl As Control = Nothing)
 
@@ -106,7 +106,7 @@ Partial Public Class ProductionInputForm
             With m_SpdInfo.Fld(22)
                 strDenkuCd = SpdComm.GetCellValue_String(Me.spd1_Main, iBaseRow + .Dan, .Retu)
             End With
-            DenkuData.FK07_GetDenkuIdx(m_Denku, strDenkuCd)
+            FK07.FK07_GetDenkuIdx(m_Denku, strDenkuCd)
 
             Dim strHinban_Kbn As String
             ' This is read before case 10 can change it. Case 7 uses it to pick LOT_GENTANKA_JYU
@@ -137,7 +137,7 @@ Partial Public Class ProductionInputForm
                             ' A result of 0 means the item was found and gusrFK02_Hin holds it.
                             ' Any other result clears both the editor and the cache, and the row
                             ' is treated as a cleared code.
-                            If ItemMaster.FK02_Search_Hin(strText, False, FK02Siyokbn.SiyoOn, "", "", "", 0, 3, 0, "", 0, 0, 0, 0) = 0 Then
+                            If FK02.FK02_Search_Hin(strText, False, FK02Siyokbn.SiyoOn, "", "", "", 0, 3, 0, "", 0, 0, 0, 0) = 0 Then
                                 m_MeisaiInput_Hin = gusrFK02_Hin
                             Else
                                 'エディタ初期化+スプレッド初期化
@@ -169,7 +169,7 @@ Partial Public Class ProductionInputForm
                     ' txtEditorStr_Cd rather than strText. The returned fields are trimmed before
                     ' they are stored.
                     If m_MeisaiInput_Souko.SOUKO_CD.Trim = "" Then
-                        ItemMaster.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False, FK02Siyokbn.SiyoAll, "", -1)
+                        FK02.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False, FK02Siyokbn.SiyoAll, "", -1)
                         With m_MeisaiInput_Souko
                             .SOUKO_CD = gusrFK02_Souko.SOUKO_CD.Trim
                             .SOUKO_RM = gusrFK02_Souko.SOUKO_RM.Trim
@@ -241,7 +241,7 @@ Partial Public Class ProductionInputForm
                     ' The item is reloaded from the row's own code in Fld(2), because
                     ' m_MeisaiInput_Hin may hold the item of another row. The search result is not
                     ' checked.
-                    ItemMaster.FK02_Search_Hin(strHinCD, False, FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+                    FK02.FK02_Search_Hin(strHinCD, False, FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
                     m_MeisaiInput_Hin = gusrFK02_Hin
                     With m_SpdInfo.Fld(10)
                         SpdComm.SetCellValue_String(Me.spd1_Main, iBaseRow + .Dan, .Retu, strText, bSet)

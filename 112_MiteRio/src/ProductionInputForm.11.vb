@@ -10,7 +10,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports COM01
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '=========================================================================================
     '   Sub     : ShowSetumei

@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " メソッド "
 
@@ -30,8 +30,8 @@ Partial Public Class ProductionInputForm
 
             ' Only a negative result aborts. Otherwise the shared gusrFK02_Tanto is read at once,
             ' before another search can replace it.
-            If ItemMaster.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, ItemMaster.FK02Siyokbn.SiyoAll, "", "") < 0 Then Exit Function
-            m_Tanto = ItemMaster.gusrFK02_Tanto
+            If FK02.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then Exit Function
+            m_Tanto = FK02.gusrFK02_Tanto
             txtTanCd.Text = m_Tanto.TAN_CD.Trim
             txtTanCd.Modified = False
             lblTanRm.Text = m_Tanto.TAN_RM.Trim
@@ -47,7 +47,7 @@ Partial Public Class ProductionInputForm
             ' record carries one.
             txtSoukoRm.Tag = ""
             txtSoukoRm.Text = ""
-            If AppGlobals.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                 txtSoukoRm.Tag = PI_HdNew.SOUKO_CD
                 txtSoukoRm.Text = PI_HdNew.SOUKO_RM
                 With txtSoukoRm
@@ -68,7 +68,7 @@ Partial Public Class ProductionInputForm
 
             ' Lot number and sell-by date are enterable only for lot-managed finished items. They
             ' become read-only once any lot count exists.
-            txtLotNo.Enabled = (m_Kanseihin.LOT_FL = AppDefinitions.genmLotFl.Lot)
+            txtLotNo.Enabled = (m_Kanseihin.LOT_FL = FKDef.genmLotFl.Lot)
             txtLotNo.ReadOnly = (m_PrdNew.LotUriCnt + m_PrdNew.LotNskCnt + m_PrdNew.LotPrdCnt > 0)
             ' A serial of 0 is shown blank rather than as "0".
             If PI_HdNew.LOT_RENBAN = 0 Then
@@ -78,7 +78,7 @@ Partial Public Class ProductionInputForm
             End If
             txtSellByYmd.Text = PI_HdNew.SELL_BY_YMD
             txtSellByYmd.Modified = False
-            txtSellByYmd.Enabled = (m_Kanseihin.LOT_FL = AppDefinitions.genmLotFl.Lot)
+            txtSellByYmd.Enabled = (m_Kanseihin.LOT_FL = FKDef.genmLotFl.Lot)
             txtSellByYmd.ReadOnly = (m_PrdNew.LotUriCnt + m_PrdNew.LotNskCnt + m_PrdNew.LotPrdCnt > 0)
 
             lblGTankaFl.Text = PI_HdNew.G_TANKA_FL
@@ -101,7 +101,7 @@ Partial Public Class ProductionInputForm
             ' Line number 0 shows blank, so a slip not tied to an order line shows nothing here.
             SetNumericLabelText(lblJLineNo_Hd, _orderName.LINE_NO)
 
-            lblNoukiYmd.Text = DateFormatUtil.ToYMDFormat(_orderName.NOUKI_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD)
+            lblNoukiYmd.Text = Com06.ToYMDFormat(_orderName.NOUKI_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
             SetNumericLabelText(lblJyuSur, _orderName.SUR)
             SetNumericLabelText(lblJyuJur, _orderName.JUR)
             lblJyuTankaFl.Text = _orderName.TANKA_FL
@@ -262,12 +262,12 @@ Partial Public Class ProductionInputForm
         Try
             PO_FocusCtl = Nothing
             PO_ErrMsg = ""
-            AppGlobals.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             '-------------------------------------------------
             '伝票No（入力の場合）
             '-------------------------------------------------
-            If m_Saiban.SAIBANHOU = AppDefinitions.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 If txtDenNo.Text = "" Then
                     PO_FocusCtl = txtDenNo
                     PO_ErrMsg = "伝票Noを入力して下さい。"
@@ -343,7 +343,7 @@ Partial Public Class ProductionInputForm
             '-------------------------------------------------
             '商品マスタ上の商品
             '-------------------------------------------------
-            intRet = ItemMaster.FK02_Search_Hin(txtKanseihinCd.Text, False, ItemMaster.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            intRet = FK02.FK02_Search_Hin(txtKanseihinCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If intRet <> 0 Then
                 PO_FocusCtl = txtKanseihinCd
                 If intRet = 15 Then
@@ -354,12 +354,12 @@ Partial Public Class ProductionInputForm
             Else
                 ' Copy the shared search result straight away, because the next ItemMaster search
                 ' overwrites it.
-                m_Kanseihin = ItemMaster.gusrFK02_Hin
+                m_Kanseihin = FK02.gusrFK02_Hin
                 lblKanseihinNm.Text = String.Concat(m_Kanseihin.HIN_NM.Trim, _
                                                     " ", m_Kanseihin.HIN_NM2.Trim)
                 ' A valid, in-use item is still rejected unless its composition flag marks it as a
                 ' finished good.
-                If m_Kanseihin.KOUSEI_FL <> AppDefinitions.genmKouseiFl.KanseiHin Then
+                If m_Kanseihin.KOUSEI_FL <> FKDef.genmKouseiFl.KanseiHin Then
                     PO_FocusCtl = OrderNoBox
                     PO_ErrMsg = "指定された商品は完成品ではありません。"
                     Exit Function
@@ -374,8 +374,8 @@ Partial Public Class ProductionInputForm
             If m_Target.JDATA_NO = 0 Then
                 'Null=完成品単独作成である場合、商品マスタ値
                 m_PrdNew.SOUKO_CD = m_Kanseihin.SOUKO_CD.Trim
-                Call ItemMaster.FK02_Search_Souko(m_Kanseihin.SOUKO_CD, False, ItemMaster.FK02Siyokbn.SiyoAll, "", -1) '倉庫名称設定
-                m_PrdNew.SOUKO_RM = ItemMaster.gusrFK02_Souko.SOUKO_RM.Trim
+                Call FK02.FK02_Search_Souko(m_Kanseihin.SOUKO_CD, False, FK02.FK02Siyokbn.SiyoAll, "", -1) '倉庫名称設定
+                m_PrdNew.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
                 ' A slip made without an order starts with a quantity of 1. Slips made from an
                 ' order take the order line's quantity.
                 m_PrdNew.SUR = 1
@@ -431,7 +431,7 @@ Partial Public Class ProductionInputForm
         Try
             PO_FocusCtl = Nothing
             PO_ErrMsg = ""
-            AppGlobals.FK01_GetUnyoInfoComm(PO_ErrMsg)
+            FK01.FK01_GetUnyoInfoComm(PO_ErrMsg)
 
             'チェック用にプライマリデータセットから生産データヘッダを読込む
             If PI_IsQuickEdit = False AndAlso txtDenNo.Text = "" Then
@@ -491,7 +491,7 @@ Partial Public Class ProductionInputForm
             End With
 
             'マスタ除外無で完成品の商品マスタ取得
-            intRet = ItemMaster.FK02_Search_Hin(txtKanseihinCd.Text, False, ItemMaster.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            intRet = FK02.FK02_Search_Hin(txtKanseihinCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If intRet <> 0 Then
                 ' The slip exists but its item record is gone, so this is reported as a system
                 ' error rather than an input error.
@@ -501,13 +501,13 @@ Partial Public Class ProductionInputForm
                 End If
                 Exit Function
             Else
-                m_Kanseihin = ItemMaster.gusrFK02_Hin
+                m_Kanseihin = FK02.gusrFK02_Hin
                 With m_PrdNew
                     ResetKjnDate(.YOTEI_YMD, .START_YMD, False)
                 End With
             End If
 
-            AppGlobals.FK01_WriteOpeLog("表示", "")
+            FK01.FK01_WriteOpeLog("表示", "")
 
             '------------------------------------
             '受注明細データを読込む（※受注より作成した場合以外は無いため、戻り値は15想定）
@@ -524,11 +524,11 @@ Partial Public Class ProductionInputForm
                     ' m_GamenKyoka is left as it was.
                     If m_Kengen.Edit = True Then
                         '入力可能年（自）範囲外の場合、ＤＢ更新不可
-                        If Trim(AppGlobals.gunyINP_MIN_YMD) <> "" Then
+                        If Trim(FK01.gunyINP_MIN_YMD) <> "" Then
                             ' These year-month-day values are compared as strings. That orders
                             ' them correctly only when both sides use the same fixed-width form
                             ' with no separators.
-                            If AppGlobals.gunyINP_MIN_YMD > m_PrdNew.DEN_YMD Then
+                            If FK01.gunyINP_MIN_YMD > m_PrdNew.DEN_YMD Then
                                 With m_GamenKyoka
                                     .EditValue = False
                                     .RowAdd = False
@@ -541,7 +541,7 @@ Partial Public Class ProductionInputForm
                                     Call Me.Show()
                                 End If
 
-                                MessageBox.Show("指定されたデータは、入力可能年月日自(" & DateFormatUtil.ToYMDFormat(AppGlobals.gunyINP_MIN_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、修正できません。", _
+                                MessageBox.Show("指定されたデータは、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、修正できません。", _
                                                 C_GAMEN_NAME, _
                                                 MessageBoxButtons.OK, _
                                                 MessageBoxIcon.Exclamation)
@@ -550,8 +550,8 @@ Partial Public Class ProductionInputForm
 
                         '一般ユーザーの場合
                         '入力可能年（至）範囲外の場合、ＤＢ更新不可
-                        If Trim(AppGlobals.gunyINP_MAX_YMD) <> "" Then
-                            If m_PrdNew.DEN_YMD > AppGlobals.gunyINP_MAX_YMD Then
+                        If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                            If m_PrdNew.DEN_YMD > FK01.gunyINP_MAX_YMD Then
 
                                 With m_GamenKyoka
                                     .EditValue = False
@@ -565,7 +565,7 @@ Partial Public Class ProductionInputForm
                                     Call Me.Show()
                                 End If
 
-                                MessageBox.Show("指定されたデータは、入力可能年月日至(" & DateFormatUtil.ToYMDFormat(AppGlobals.gunyINP_MAX_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、修正できません。", _
+                                MessageBox.Show("指定されたデータは、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、修正できません。", _
                                                 C_GAMEN_NAME, _
                                                 MessageBoxButtons.OK, _
                                                 MessageBoxIcon.Exclamation)
@@ -611,11 +611,11 @@ Partial Public Class ProductionInputForm
 
                 Case Else
                     '入力可能年（自）範囲外の場合、ＤＢ更新不可
-                    If Trim(AppGlobals.gunyINP_MIN_YMD) <> "" Then
-                        If AppGlobals.gunyINP_MIN_YMD > m_PrdNew.DEN_YMD Then
+                    If Trim(FK01.gunyINP_MIN_YMD) <> "" Then
+                        If FK01.gunyINP_MIN_YMD > m_PrdNew.DEN_YMD Then
                             m_GamenKyoka.DbKousin = False
 
-                            MessageBox.Show("指定されたデータは、入力可能年月日自(" & DateFormatUtil.ToYMDFormat(AppGlobals.gunyINP_MIN_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、削除できません。", _
+                            MessageBox.Show("指定されたデータは、入力可能年月日自(" & Com06.ToYMDFormat(FK01.gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")未満のため、削除できません。", _
                                             C_GAMEN_NAME, _
                                             MessageBoxButtons.OK, _
                                             MessageBoxIcon.Exclamation)
@@ -624,11 +624,11 @@ Partial Public Class ProductionInputForm
 
                     '一般ユーザーの場合
                     '入力可能年（至）範囲外の場合、ＤＢ更新不可
-                    If Trim(AppGlobals.gunyINP_MAX_YMD) <> "" Then
-                        If m_PrdNew.DEN_YMD > AppGlobals.gunyINP_MAX_YMD Then
+                    If Trim(FK01.gunyINP_MAX_YMD) <> "" Then
+                        If m_PrdNew.DEN_YMD > FK01.gunyINP_MAX_YMD Then
                             m_GamenKyoka.DbKousin = False
 
-                            MessageBox.Show("指定されたデータは、入力可能年月日至(" & DateFormatUtil.ToYMDFormat(AppGlobals.gunyINP_MAX_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、削除できません。", _
+                            MessageBox.Show("指定されたデータは、入力可能年月日至(" & Com06.ToYMDFormat(FK01.gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")超のため、削除できません。", _
                                              C_GAMEN_NAME, _
                                              MessageBoxButtons.OK, _
                                              MessageBoxIcon.Exclamation)
@@ -711,13 +711,13 @@ Partial Public Class ProductionInputForm
                         End If
 
                     Case lblJyuSur.Name
-                        .Text = Format(CDec(PI_Value), AppGlobals.gstrFmtSurSyosuDisp)
+                        .Text = Format(CDec(PI_Value), FK01.gstrFmtSurSyosuDisp)
 
                     Case lblJyuJur.Name
-                        .Text = Format(CDec(PI_Value), AppGlobals.gstrFmtJurSyosuDisp)
+                        .Text = Format(CDec(PI_Value), FK01.gstrFmtJurSyosuDisp)
 
                     Case lblJyuTanka.Name
-                        .Text = Format(CDec(PI_Value), AppGlobals.gstrFmtTankaSyosuDisp)
+                        .Text = Format(CDec(PI_Value), FK01.gstrFmtTankaSyosuDisp)
 
                     Case Else
                         ' Labels without a format of their own get thousands separators and no

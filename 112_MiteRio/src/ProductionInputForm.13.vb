@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread
 
 Partial Public Class ProductionInputForm
 
-    Inherits CommonFormBase '共通
+    Inherits FRM_COM01_001 '共通
 
     '■■■ 画面制御情報 ■■■
 
@@ -159,14 +159,14 @@ Partial Public Class ProductionInputForm
                     With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_CmnFlg)
                         WW_Text = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    DenkuData.FK07_GetDenkuIdx(m_Denku, WW_Text)
+                    FK07.FK07_GetDenkuIdx(m_Denku, WW_Text)
 
                     With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_HinBn)
                         WW_Btu_HinCd = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
 
-                    Select Case AppGlobals.gunyUSE_SOUKO
-                        Case AppDefinitions.genmKyokaKbn.Ari                            '使用
+                    Select Case FK01.gunyUSE_SOUKO
+                        Case FKDef.genmKyokaKbn.Ari                            '使用
 
                             With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_HnsKbn)
                                 WW_Btu_NyuSyuKbn = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
@@ -246,7 +246,7 @@ Partial Public Class ProductionInputForm
         Dim WW_Set_BD_Genka As Decimal              '原価金額にセットする値
         Dim WW_Btu_BD_TankaKbn As String            '単価区分(P,B)
         Dim WW_Btu_BD_Tanka As Decimal              '単価
-        Dim WW_Btu_BD_SiireKingakuHasu As AppDefinitions.genmKngHsuFl               '金額端数区分
+        Dim WW_Btu_BD_SiireKingakuHasu As FKDef.genmKngHsuFl               '金額端数区分
 
         '初期値
         WW_CntbyLineClickOrLeave = 0
@@ -295,7 +295,7 @@ Partial Public Class ProductionInputForm
                         WW_Btu_BD_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
                     With .Fld(ProductionSlipStore.SPR1_OFST.Col_Genka_SiireKingakuHasu)                 '金額端数
-                        WW_Btu_BD_SiireKingakuHasu = CType(SpdComm.GetCellValue_Integer(spd1_Main, WW_RowIdx + .Dan, .Retu), AppDefinitions.genmKngHsuFl)
+                        WW_Btu_BD_SiireKingakuHasu = CType(SpdComm.GetCellValue_Integer(spd1_Main, WW_RowIdx + .Dan, .Retu), FKDef.genmKngHsuFl)
                     End With
 
                     ' Only lines whose common flag is "A11" and that carry an item code follow the
@@ -538,9 +538,9 @@ Partial Public Class ProductionInputForm
 
         Dim WW_Ret As Integer
 
-        Dim WW_ZaikoYouhi As AppDefinitions.StockNeedFlag
-        Dim WW_Zaiko As InventoryCalc.gtypFK11ZaikoM = Nothing
-        Dim WW_Ruikei As InventoryCalc.gtypFK11RuikeiSum = Nothing
+        Dim WW_ZaikoYouhi As FKDef.StockNeedFlag
+        Dim WW_Zaiko As FK11.gtypFK11ZaikoM = Nothing
+        Dim WW_Ruikei As FK11.gtypFK11RuikeiSum = Nothing
 
         Dim WW_WITHOUT_DATA_NO As Integer = 0   '0：指定しない
 
@@ -551,7 +551,7 @@ Partial Public Class ProductionInputForm
         Dim WW_JyuZanSur As Decimal = 0         '受注残数
         Dim WW_JyuZanJur As Decimal = 0         '受注残重量
 
-        Dim WW_Jyogai As New List(Of InventoryCalc.gtypFK11JogaiMeisai)   'リスト初期化
+        Dim WW_Jyogai As New List(Of FK11.gtypFK11JogaiMeisai)   'リスト初期化
 
         Try
 
@@ -578,7 +578,7 @@ Partial Public Class ProductionInputForm
 
             '最大最小在庫数を取得
             '    ≫ 在庫マスタ項目取得
-            WW_Ret = InventoryCalc.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, WW_Zaiko, WW_ZaikoYouhi, PO_ErrMsg)
+            WW_Ret = FK11.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, WW_Zaiko, WW_ZaikoYouhi, PO_ErrMsg)
             ' Only 0 and 15 are treated as a usable master record. Any other value leaves the -255
             ' result with whatever message the read set.
             Select Case WW_Ret
@@ -599,7 +599,7 @@ Partial Public Class ProductionInputForm
                     End Select
 
                     '実在庫数（当日在庫）を算出
-                    WW_Ret = InventoryCalc.GetRuikeiSumLot(PI_SoukoCd, PI_HinCd, PI_LotRen, WW_Zaiko.ST_KAZN_YMD, _
+                    WW_Ret = FK11.GetRuikeiSumLot(PI_SoukoCd, PI_HinCd, PI_LotRen, WW_Zaiko.ST_KAZN_YMD, _
                                                   PI_KjnYmd, WW_Ruikei, PO_ErrMsg, "A", _
                                                   WW_WITHOUT_DATA_NO, True)
 
@@ -608,7 +608,7 @@ Partial Public Class ProductionInputForm
                     End If
 
                     '受注残数の計算
-                    WW_Ret = InventoryCalc.GetJyuZanSur(PI_SoukoCd, PI_HinCd, WW_JyuZanSur, WW_JyuZanJur, PO_ErrMsg, WW_Jyogai, 0, 0, PI_LotRen)
+                    WW_Ret = FK11.GetJyuZanSur(PI_SoukoCd, PI_HinCd, WW_JyuZanSur, WW_JyuZanJur, PO_ErrMsg, WW_Jyogai, 0, 0, PI_LotRen)
                     If WW_Ret < 0 Then
                         Exit Function
                     End If
@@ -665,10 +665,10 @@ Partial Public Class ProductionInputForm
 
         Dim WW_Ret As Integer
 
-        Dim WW_ZaikoYouhi As AppDefinitions.StockNeedFlag
-        Dim WW_Zaiko As InventoryCalc.gtypFK11ZaikoM = Nothing
-        Dim WW_Ruikei As InventoryCalc.gtypFK11RuikeiSum = Nothing
-        Dim WW_Ruikei_Tan As InventoryCalc.gtypFK11RuikeiSum = Nothing
+        Dim WW_ZaikoYouhi As FKDef.StockNeedFlag
+        Dim WW_Zaiko As FK11.gtypFK11ZaikoM = Nothing
+        Dim WW_Ruikei As FK11.gtypFK11RuikeiSum = Nothing
+        Dim WW_Ruikei_Tan As FK11.gtypFK11RuikeiSum = Nothing
 
         Dim WW_WITHOUT_DATA_NO As Integer = 0   '0：指定しない
 
@@ -704,7 +704,7 @@ Partial Public Class ProductionInputForm
 
             '最大最小在庫数を取得
             '    ≫ 在庫マスタ項目取得
-            WW_Ret = InventoryCalc.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, WW_Zaiko, WW_ZaikoYouhi, PO_ErrMsg)
+            WW_Ret = FK11.Read_M53_SOUKO_HIN(PI_SoukoCd, PI_HinCd, WW_Zaiko, WW_ZaikoYouhi, PO_ErrMsg)
             Select Case WW_Ret
                 Case 0, 15
 
@@ -720,7 +720,7 @@ Partial Public Class ProductionInputForm
                     End Select
 
                     '実在庫数（当日在庫）を算出
-                    WW_Ret = InventoryCalc.GetRuikeiSum(PI_SoukoCd, PI_HinCd, WW_Zaiko.ST_KAZN_YMD, _
+                    WW_Ret = FK11.GetRuikeiSum(PI_SoukoCd, PI_HinCd, WW_Zaiko.ST_KAZN_YMD, _
                                                PI_KjnYmd, WW_Ruikei, PO_ErrMsg, "A", _
                                                WW_WITHOUT_DATA_NO, True, "", 0)
 
@@ -729,7 +729,7 @@ Partial Public Class ProductionInputForm
                     End If
 
                     '参照単票を含まない実在庫数（当日在庫）を算出
-                    WW_Ret = InventoryCalc.GetRuikeiSum_Moto(PI_SoukoCd, PI_HinCd, WW_Zaiko.ST_KAZN_YMD, _
+                    WW_Ret = FK11.GetRuikeiSum_Moto(PI_SoukoCd, PI_HinCd, WW_Zaiko.ST_KAZN_YMD, _
                                                PI_KjnYmd, WW_Ruikei_Tan, PO_ErrMsg, "A", _
                                                WW_WITHOUT_DATA_NO)
 
@@ -740,7 +740,7 @@ Partial Public Class ProductionInputForm
                     End If
 
                     '発注残数の計算
-                    WW_Ret = InventoryCalc.GetHtuZanSur(PI_SoukoCd, PI_HinCd, PI_KjnYmd, _
+                    WW_Ret = FK11.GetHtuZanSur(PI_SoukoCd, PI_HinCd, PI_KjnYmd, _
                                                 PI_KjnYmd, WW_HtuZanSur, WW_HtuZanJur, _
                                                 PO_ErrMsg, 0, 0, WW_WITHOUT_DATA_NO)
 
@@ -751,7 +751,7 @@ Partial Public Class ProductionInputForm
                     End If
 
                     '受注残数の計算
-                    WW_Ret = InventoryCalc.GetJyuZanSur(PI_SoukoCd, PI_HinCd, WW_JyuZanSur, WW_JyuZanJur, PO_ErrMsg, 0, 0, WW_WITHOUT_DATA_NO, 0)
+                    WW_Ret = FK11.GetJyuZanSur(PI_SoukoCd, PI_HinCd, WW_JyuZanSur, WW_JyuZanJur, PO_ErrMsg, 0, 0, WW_WITHOUT_DATA_NO, 0)
 
                     If WW_Ret < 0 Then
                         Exit Function
@@ -784,7 +784,7 @@ Partial Public Class ProductionInputForm
                     PO_GenZaiko.JituJur = WW_Zaiko.ST_KAZN_JUR + WW_Ruikei.JUR
 
                     '有効在庫数の算出
-                    If AppGlobals.gunyYUKOUZAIKO_KBN = AppDefinitions.AvailableStockKind.Yes Then
+                    If FK01.gunyYUKOUZAIKO_KBN = FKDef.AvailableStockKind.Yes Then
                         '有効在庫使用区分がありの場合、発注残数を含める。
                         PO_GenZaiko.YukoSur = WW_Zaiko.ST_KAZN_SUR + WW_Ruikei_Tan.SUR + WW_HtuZanSur - WW_JyuZanSur
                         ' Example: opening 100, adjusted sum 25, purchase backlog 12, sales

@@ -1,5 +1,5 @@
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '******************************************************************************
     '**  処理概要  : 明細の倉庫・商品別数量合計
@@ -126,16 +126,16 @@ Partial Public Class ProductionInputForm
     '******************************************************************************
     '**  処理概要  : 指定商品の全倉庫の在庫計算
     '******************************************************************************
-    Private Function CalcAllZaiko(PI_HinCd As String, PI_KJnYmd As String, ByRef PO_ZaikoArg As InventoryDefs.gtypFK13ZaikoArg, ByRef PO_ErrMsg As String) As Integer
+    Private Function CalcAllZaiko(PI_HinCd As String, PI_KJnYmd As String, ByRef PO_ZaikoArg As FK13.gtypFK13ZaikoArg, ByRef PO_ErrMsg As String) As Integer
 
         ' Returns 0 on success and -255 on error with PO_ErrMsg set. It returns 15 with no message
         ' when the adapter reports Inv.
         Dim ret As Integer = -255
-        Dim retDB As CommonDefs.Com01Err
+        Dim retDB As Com01Def.Com01Err
         Dim SelSQL As String
         Dim RS As DataSet = Nothing
-        Dim uTotalZaiko As InventoryCalc.gtypFK11RuikeiSum = Nothing
-        Dim uTotalZaiko_Moto As InventoryCalc.gtypFK11RuikeiSum = Nothing
+        Dim uTotalZaiko As FK11.gtypFK11RuikeiSum = Nothing
+        Dim uTotalZaiko_Moto As FK11.gtypFK11RuikeiSum = Nothing
         Dim HtuZanSur, HtuZanJur As Decimal
         Dim JyuZanSur, JyuZanJur As Decimal
         Dim SouHtuZanSur, SouHtuZanJur As Decimal '*** 現在庫引当前
@@ -238,9 +238,9 @@ Partial Public Class ProductionInputForm
 
             RS = New DataSet
             retDB = gcnnMain.ExecuteAdapter(SelSQL, RS, "")
-            If retDB <> CommonDefs.Com01Err.Nml Then
+            If retDB <> Com01Def.Com01Err.Ok Then
                 ' Inv exits with no message, so callers see 15 rather than a negative code.
-                If retDB = CommonDefs.Com01Err.Inv Then
+                If retDB = Com01Def.Com01Err.Inv Then
                     ret = 15
                     Exit Try
                 End If
@@ -269,29 +269,29 @@ Partial Public Class ProductionInputForm
                         Exit Try
                     End If
                     '履歴を更新する在庫数
-                    If InventoryCalc.GetRuikeiSum(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd,
+                    If FK11.GetRuikeiSum(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd,
                                          gunyZAIKO_KAISI_YMD, PI_KJnYmd,
                                          uTotalZaiko, PO_ErrMsg, "A",
                                          I_DataNo, True, "", 0) < 0 Then
                         Exit Try
                     End If
                     '履歴を更新しない在庫数
-                    If InventoryCalc.GetRuikeiSum_Moto(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd,
+                    If FK11.GetRuikeiSum_Moto(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd,
                                          gunyZAIKO_KAISI_YMD, PI_KJnYmd,
                                          uTotalZaiko_Moto, PO_ErrMsg, "A",
                                          I_DataNo) < 0 Then
                         Exit Try
                     End If
                     '引当数
-                    If InventoryCalc.GetHtuZanSur(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd, PI_KJnYmd, PI_KJnYmd, HtuZanSur, HtuZanJur, PO_ErrMsg, 0, 0, I_DataNo) < 0 Then
+                    If FK11.GetHtuZanSur(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd, PI_KJnYmd, PI_KJnYmd, HtuZanSur, HtuZanJur, PO_ErrMsg, 0, 0, I_DataNo) < 0 Then
                         Exit Try
                     End If
                     '現在庫引当数
-                    If InventoryCalc.GetHtuZanSur(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd, "", "", SouHtuZanSur, SouHtuZanJur, PO_ErrMsg, 0, 0, I_DataNo) < 0 Then
+                    If FK11.GetHtuZanSur(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd, "", "", SouHtuZanSur, SouHtuZanJur, PO_ErrMsg, 0, 0, I_DataNo) < 0 Then
                         Exit Try
                     End If
                     '受注数
-                    If InventoryCalc.GetJyuZanSur(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd, JyuZanSur, JyuZanJur, PO_ErrMsg, 0, 0, I_DataNo, 0) < 0 Then
+                    If FK11.GetJyuZanSur(PO_ZaikoArg.Meisai(I).SOUKO_CD, PI_HinCd, JyuZanSur, JyuZanJur, PO_ErrMsg, 0, 0, I_DataNo, 0) < 0 Then
                         Exit Try
                     End If
                     '明細で入力済の数量を差し引く
@@ -382,7 +382,7 @@ Partial Public Class ProductionInputForm
     Private Function Read_M52_HIN(PI_HinCd As String, ByRef PO_HinNm1 As String, ByRef PO_JigyouCd As String, ByRef PO_JiryouRm As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim ret As Integer = -255
-        Dim retDB As CommonDefs.Com01Err
+        Dim retDB As Com01Def.Com01Err
         Dim SelSQL As String
         Dim RS As DataSet = Nothing
 
@@ -412,8 +412,8 @@ Partial Public Class ProductionInputForm
 
             RS = New DataSet
             retDB = gcnnMain.ExecuteAdapter(SelSQL, RS, "")
-            If retDB <> CommonDefs.Com01Err.Nml Then
-                If retDB = CommonDefs.Com01Err.Inv Then
+            If retDB <> Com01Def.Com01Err.Ok Then
+                If retDB = Com01Def.Com01Err.Inv Then
                     ret = 15
                     Exit Try
                 End If
@@ -453,15 +453,15 @@ Partial Public Class ProductionInputForm
     ''' at PI_FirstRow. Returns 0 when a warehouse is chosen and 100 when the dialog returns 100.
     ''' Otherwise it returns -255 with PO_SelSouko reset.
     ''' </summary>
-    Private Function ShowZaikoBox(PI_FirstRow As Integer, PI_CanSelect As Boolean, ByRef PO_SelSouko As InventoryDefs.gtypFK13SelData) As Integer
+    Private Function ShowZaikoBox(PI_FirstRow As Integer, PI_CanSelect As Boolean, ByRef PO_SelSouko As FK13.gtypFK13SelData) As Integer
 
         Dim ret As Integer = -255
         Dim retSub As Integer
         Dim SS As String = ""
         Dim I_HinCd As String = ""
         Dim I_SouCd As String = ""
-        Dim ZaikoArg As New InventoryDefs.gtypFK13ZaikoArg
-        Dim ViewArg As New InventoryDefs.gtypFK13ZaikoArg
+        Dim ZaikoArg As New FK13.gtypFK13ZaikoArg
+        Dim ViewArg As New FK13.gtypFK13ZaikoArg
         Dim I_Cnt As Integer = -1
 
         Try
@@ -545,7 +545,7 @@ Partial Public Class ProductionInputForm
             ViewArg.InitSel_SOUKO_CD = ZaikoArg.InitSel_SOUKO_CD
 
             '倉庫在庫照会ボックスを表示
-            retSub = InventoryDefs.ShowSansyo(Me, ViewArg, PO_SelSouko)
+            retSub = FK13.ShowSansyo(Me, ViewArg, PO_SelSouko)
             ' Any nonzero result clears PO_SelSouko, so callers never get a partial selection.
             If retSub <> 0 Then
                 If retSub = 100 Then

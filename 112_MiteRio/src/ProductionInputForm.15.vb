@@ -5,15 +5,15 @@ Imports FarPoint.CalcEngine
 Imports AppDefinitions
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Function ShowZaikoBox(ByVal PI_HinCd As String, ByVal PI_SoukoCd As String, ByVal PI_CanSelect As Boolean,
-                                  ByRef PO_SelSouko As InventoryDefs.gtypFK13SelData) As Integer
+                                  ByRef PO_SelSouko As FK13.gtypFK13SelData) As Integer
 
         Dim RtnCd As Integer
         Dim ErrMsg As String = ""
-        Dim wArg As InventoryDefs.gtypFK13ZaikoArg = Nothing     '参照元データ
-        Dim wArg2 As InventoryDefs.gtypFK13ZaikoArg = Nothing    '参照先データ
+        Dim wArg As FK13.gtypFK13ZaikoArg = Nothing     '参照元データ
+        Dim wArg2 As FK13.gtypFK13ZaikoArg = Nothing    '参照先データ
         Dim meisaiCnt As Integer = -1                   '参照先FK13ZaikoArg.Meisaiの行数
 
         ' Returns 0 on success, 100 when the reference screen returns 100, and -255 on any other
@@ -90,7 +90,7 @@ Partial Public Class ProductionInputForm
             wArg2.Total = wArg.Total
             wArg2.CanSelect = wArg.CanSelect
             wArg2.InitSel_SOUKO_CD = wArg.InitSel_SOUKO_CD
-            RtnCd = InventoryDefs.ShowSansyo(Me, wArg2, PO_SelSouko)
+            RtnCd = FK13.ShowSansyo(Me, wArg2, PO_SelSouko)
             If RtnCd <> 0 Then
                 If RtnCd = 100 Then ShowZaikoBox = 100
                 PO_SelSouko.Initialize()

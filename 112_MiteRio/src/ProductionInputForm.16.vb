@@ -6,7 +6,7 @@ Imports System.Text
 #End Region
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数"
 #End Region
@@ -30,9 +30,9 @@ Partial Public Class ProductionInputForm
 
         'ローカル変数の宣言
         Dim strErrMsg As String = ""
-        Dim typSpdCols As SlipLookup.gtypFK05ColStyles = Nothing
-        Dim prdDataLst As List(Of SlipLookup.gtypFK05Data) = New List(Of SlipLookup.gtypFK05Data)
-        Dim typSpdData As SlipLookup.gtypFK05Data = Nothing
+        Dim typSpdCols As FK05.gtypFK05ColStyles = Nothing
+        Dim prdDataLst As List(Of FK05.gtypFK05Data) = New List(Of FK05.gtypFK05Data)
+        Dim typSpdData As FK05.gtypFK05Data = Nothing
         Dim intRowCnt As Integer
 
         Try
@@ -127,11 +127,11 @@ Partial Public Class ProductionInputForm
                     End If
 
                     Select Case PI_DataLst(intRowCnt).PRD_STATE
-                        Case AppDefinitions.genmPrdState.Mi
+                        Case FKDef.genmPrdState.Mi
                             typSpdData.Fld_3 = "未着手"
-                        Case AppDefinitions.genmPrdState.Start
+                        Case FKDef.genmPrdState.Start
                             typSpdData.Fld_3 = "生産中"
-                        Case AppDefinitions.genmPrdState.Finish
+                        Case FKDef.genmPrdState.Finish
                             typSpdData.Fld_3 = "完了"
                     End Select
                     typSpdData.Fld_4 = PI_DataLst(intRowCnt).KANSEIHIN_CD
@@ -190,7 +190,7 @@ Partial Public Class ProductionInputForm
         Read_D07_JYU_BD = -255
 
         'ローカル変数の宣言
-        Dim udtError As CommonDefs.Com01Err
+        Dim udtError As Com01Def.Com01Err
         Dim strSQL As New StringBuilder
         Dim strWhere As String
         Dim typData As DataSet = Nothing
@@ -290,8 +290,8 @@ Partial Public Class ProductionInputForm
 
             '読込み結果設定
             udtError = gcnnMain.ExecuteAdapter(strSQL.ToString(), typData, "")
-            If udtError <> CommonDefs.Com01Err.OK Then
-                If udtError = CommonDefs.Com01Err.Inv Then
+            If udtError <> Com01Def.Com01Err.OK Then
+                If udtError = Com01Def.Com01Err.Inv Then
                     ' On Inv the method returns 15 and leaves PO_ErrMsg empty, so the caller must
                     ' handle this code without a message. Any other failure keeps -255 and sets
                     ' PO_ErrMsg.
@@ -403,7 +403,7 @@ Partial Public Class ProductionInputForm
         Read_M52_HIN_Buzai = -255
 
         'ローカル変数の宣言
-        Dim udtError As CommonDefs.Com01Err
+        Dim udtError As Com01Def.Com01Err
         Dim sbSQL As New StringBuilder
         Dim dsTarget As DataSet = Nothing
         Dim typBuzai As ProductionSlipStore.ProductionDetail = Nothing
@@ -418,7 +418,7 @@ Partial Public Class ProductionInputForm
 
             ' m_DenkuPrdAll must already hold an "A11" entry, because index is used without a
             ' check for the line name and the price sign of every component.
-            index = DenkuData.FK07_GetDenkuIdx(m_DenkuPrdAll, "A11")
+            index = FK07.FK07_GetDenkuIdx(m_DenkuPrdAll, "A11")
 
             '取得条件を作成
             sbSQL.Length = 0
@@ -461,8 +461,8 @@ Partial Public Class ProductionInputForm
 
             '読込み結果設定
             udtError = gcnnMain.ExecuteAdapter(sbSQL.ToString(), dsTarget, "")
-            If udtError <> CommonDefs.Com01Err.OK Then
-                If udtError = CommonDefs.Com01Err.Inv Then
+            If udtError <> Com01Def.Com01Err.OK Then
+                If udtError = Com01Def.Com01Err.Inv Then
                     ' On Inv the method returns 15 with PO_ErrMsg empty. Any other failure keeps
                     ' -255 and sets PO_ErrMsg.
                     Read_M52_HIN_Buzai = 15

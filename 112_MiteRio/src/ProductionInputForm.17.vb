@@ -1,6 +1,6 @@
 Imports FarPoint.Win.Spread.CellType
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォーム固有定数
 
@@ -363,7 +363,7 @@ Partial Public Class ProductionInputForm
                     spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
                 Else
                     'チェックOFFのとき・・・画面の初期処理で設定されている色にもどす
-                    spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = ControlDefinitions.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, m_SpdInfo.Fld(0).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
                     'セルの値によって色の設定、ロック設定を行う
                     Call SpdSetCellState_OneLine(PI_FirstRow)
                 End If

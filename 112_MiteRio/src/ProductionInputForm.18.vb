@@ -12,7 +12,7 @@ Imports AppGlobals
 Imports SpdComm2
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ' Spreadの情報
 
@@ -49,9 +49,9 @@ Partial Public Class ProductionInputForm
         Dim w_Tanka As Decimal
         Dim w_Irisu As Decimal
         Dim w_Kin As Decimal
-        Dim w_ZaikoYouhiKbn As AppDefinitions.StockNeedFlag
-        Dim w_KingakuHasuKbn As AppDefinitions.genmKngHsuFl
-        Dim w_Store As AppDefinitions.genmLotFl
+        Dim w_ZaikoYouhiKbn As FKDef.StockNeedFlag
+        Dim w_KingakuHasuKbn As FKDef.genmKngHsuFl
+        Dim w_Store As FKDef.genmLotFl
 
         Try
             With m_SpdInfo
@@ -65,7 +65,7 @@ Partial Public Class ProductionInputForm
                 End With
                 ' Every sign factor below comes from this table entry, so the stage code must be
                 ' read before any quantity or price is rewritten.
-                w_idx = DenkuData.FK07_GetDenkuIdx(m_Denku, w_sDenkuKbn)
+                w_idx = FK07.FK07_GetDenkuIdx(m_Denku, w_sDenkuKbn)
 
                 '客先
                 With .Fld(2)
@@ -101,7 +101,7 @@ Partial Public Class ProductionInputForm
 
                 '"受払種類"
                 With .Fld(25)
-                    w_Store = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), AppDefinitions.genmLotFl)
+                    w_Store = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmLotFl)
                 End With
 
                 '"入数"
@@ -111,12 +111,12 @@ Partial Public Class ProductionInputForm
 
                 '"在庫要否"
                 With .Fld(28)
-                    w_ZaikoYouhiKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), AppDefinitions.StockNeedFlag)
+                    w_ZaikoYouhiKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.StockNeedFlag)
                 End With
 
                 '"金額端数区分"
                 With .Fld(30)
-                    w_KingakuHasuKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), AppDefinitions.genmKngHsuFl)
+                    w_KingakuHasuKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmKngHsuFl)
                 End With
 
                 '段区分の符号を設定する
@@ -186,7 +186,7 @@ Partial Public Class ProductionInputForm
                     End With
 
                     '倉庫を使用する場合
-                    If AppGlobals.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         '場所
                         With .Fld(5)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
@@ -246,7 +246,7 @@ Partial Public Class ProductionInputForm
                     End With
 
                     '"受払種類"
-                    w_Store = AppDefinitions.genmLotFl.Normal
+                    w_Store = FKDef.genmLotFl.Normal
                     With .Fld(25)
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, w_Store)
                     End With
@@ -263,7 +263,7 @@ Partial Public Class ProductionInputForm
                     End With
 
                     '"在庫要否"
-                    w_ZaikoYouhiKbn = AppDefinitions.StockNeedFlag.NotNeed
+                    w_ZaikoYouhiKbn = FKDef.StockNeedFlag.NotNeed
                     With .Fld(28)
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, w_ZaikoYouhiKbn)
                     End With
@@ -274,7 +274,7 @@ Partial Public Class ProductionInputForm
                     End With
 
                     '"金額端数区分"
-                    w_KingakuHasuKbn = AppDefinitions.genmKngHsuFl.Down
+                    w_KingakuHasuKbn = FKDef.genmKngHsuFl.Down
                     With .Fld(30)
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, w_KingakuHasuKbn)
                     End With

@@ -8,7 +8,7 @@ Imports AppDefinitions
 Imports SpdComm2
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '****************************************
     '*品名コード入力時の明細セット処理
@@ -31,7 +31,7 @@ Partial Public Class ProductionInputForm
         Dim wk_TankaNuki As Decimal
         Dim wk_SireLotZankaTnk2 As Decimal
         Dim wk_G_TANKA_FL As String = "P"
-        Dim wk_LotFl As AppDefinitions.genmLotFl
+        Dim wk_LotFl As FKDef.genmLotFl
         Try
             'データ区分・電区・電区名のセット
             Call SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(21).Dan, m_SpdInfo.Fld(21).Retu)
@@ -131,7 +131,7 @@ Partial Public Class ProductionInputForm
                     End If
 
                 End If
-                If wk_LotFl = AppDefinitions.genmLotFl.Lot Then
+                If wk_LotFl = FKDef.genmLotFl.Lot Then
                     Dim wk_SelLot_Rec As LotSelection = Nothing
                     ' A return of 0 means a lot was chosen. With any other result,
                     ' wk_SireLotZankaTnk2 stays 0, so a Lot cost method gives a price of 0.

@@ -1,5 +1,5 @@
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 	'Spreadの情報
@@ -148,7 +148,7 @@ Partial Public Class ProductionInputForm
         Dim Sur As Decimal
         Dim Kousei_Sur As Decimal
         Dim Tanka As Decimal
-        Dim KngHsuFl As AppDefinitions.genmKngHsuFl
+        Dim KngHsuFl As FKDef.genmKngHsuFl
         Dim Kin As Decimal
         Dim TanTani_CD As String = "P"
 
@@ -195,7 +195,7 @@ Partial Public Class ProductionInputForm
         Dim Sur As Decimal
         Dim Kousei_Sur As Decimal
         Dim Tanka As Decimal
-        Dim KngHsuFl As AppDefinitions.genmKngHsuFl
+        Dim KngHsuFl As FKDef.genmKngHsuFl
         Dim Kin As Decimal
         Dim TanTani_CD As String = "P"
 
@@ -269,7 +269,7 @@ Partial Public Class ProductionInputForm
     ''' records that are not lot managed.
     ''' </summary>
     Private Sub SpdInput_On_GTankaFl(ByVal PI_FirstRow As Integer _
-                                        , ByVal PI_HinStruct As ItemMaster.gtypHin_Rec _
+                                        , ByVal PI_HinStruct As FK02.gtypHin_Rec _
                                         , Optional PI_RefreshTotal As Boolean = True)
         '原単価基準入数フラグ変更時 原単価・金額計算
 
@@ -287,10 +287,10 @@ Partial Public Class ProductionInputForm
 
         Dim Zaiko_Tank As Decimal = 0
         Dim ZaikoKin As Decimal
-        Dim KngHsuFl As AppDefinitions.genmKngHsuFl
+        Dim KngHsuFl As FKDef.genmKngHsuFl
 
-        Dim genzaikoFl As AppDefinitions.genmGenkaHou = AppDefinitions.genmGenkaHou.Lot
-        Dim lotFl As AppDefinitions.genmLotFl
+        Dim genzaikoFl As FKDef.genmGenkaHou = FKDef.genmGenkaHou.Lot
+        Dim lotFl As FKDef.genmLotFl
 
 
         Try
@@ -320,23 +320,23 @@ Partial Public Class ProductionInputForm
                 ' Any combination not matched below leaves Zaiko_Tank at 0, and 0 is then written
                 ' as the cost price. This includes a lot record with serial 0 and a unit code
                 ' other than "P" or "K" in the first two branches.
-                If lotFl = AppDefinitions.genmLotFl.Normal And genzaikoFl = AppDefinitions.genmGenkaHou.StandardCost Then
+                If lotFl = FKDef.genmLotFl.Normal And genzaikoFl = FKDef.genmGenkaHou.StandardCost Then
                     Select Case TanTani_CD
                         Case "P"
                             Zaiko_Tank = PI_HinStruct.HGEN_TNK_NUKI
                         Case "K"
                             Zaiko_Tank = PI_HinStruct.HGEN_JUR_TNK_NUKI
                     End Select
-                ElseIf lotFl = AppDefinitions.genmLotFl.Normal And (genzaikoFl = AppDefinitions.genmGenkaHou.LastSir Or _
-                                                genzaikoFl = AppDefinitions.genmGenkaHou.MonthAvg Or _
-                                                genzaikoFl = AppDefinitions.genmGenkaHou.SoukoMovingAvg) Then
+                ElseIf lotFl = FKDef.genmLotFl.Normal And (genzaikoFl = FKDef.genmGenkaHou.LastSir Or _
+                                                genzaikoFl = FKDef.genmGenkaHou.MonthAvg Or _
+                                                genzaikoFl = FKDef.genmGenkaHou.SoukoMovingAvg) Then
                     Select Case TanTani_CD
                         Case "P"
                             Zaiko_Tank = PI_HinStruct.ZAIKO_TNK_NUKI
                         Case "K"
                             Zaiko_Tank = PI_HinStruct.ZAIKO_JUR_TNK_NUKI
                     End Select
-                ElseIf lotFl = AppDefinitions.genmLotFl.Lot AndAlso LotReNbn <> 0 Then
+                ElseIf lotFl = FKDef.genmLotFl.Lot AndAlso LotReNbn <> 0 Then
                     Dim arg As New FK13Lot.gtypFK13LotZaikoArg
 
                     arg.Initialize()
@@ -396,7 +396,7 @@ Partial Public Class ProductionInputForm
         Dim Sur As Decimal
         Dim Kousei_Sur As Decimal
         Dim Tanka As Decimal
-        Dim KngHsuFl As AppDefinitions.genmKngHsuFl
+        Dim KngHsuFl As FKDef.genmKngHsuFl
         Dim Kin As Decimal
         Dim TanTani_CD As String = "P"
 

@@ -1,5 +1,5 @@
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '固定値
 
@@ -15,9 +15,9 @@ Partial Public Class ProductionInputForm
         Dim wHinmCd As String               '品目コード
         Dim wInputHinmCd As String
         Dim wSouko As String                '倉庫コード
-        Dim wLotFl As AppDefinitions.genmLotFl             'ロットFL
-        Dim wZaikoYouhi As AppDefinitions.StockNeedFlag    '在庫要否
-        Dim wGenkaHou As AppDefinitions.genmGenkaHou       '原価方法
+        Dim wLotFl As FKDef.genmLotFl             'ロットFL
+        Dim wZaikoYouhi As FKDef.StockNeedFlag    '在庫要否
+        Dim wGenkaHou As FKDef.genmGenkaHou       '原価方法
 
         Try
             With m_SpdInfo
@@ -26,9 +26,9 @@ Partial Public Class ProductionInputForm
                 wHinmCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(22).Dan, .Fld(22).Retu)
                 wInputHinmCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu)
                 wSouko = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu)
-                wLotFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu), AppDefinitions.genmLotFl)
-                wZaikoYouhi = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu), AppDefinitions.StockNeedFlag)
-                wGenkaHou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu), AppDefinitions.genmGenkaHou)
+                wLotFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu), FKDef.genmLotFl)
+                wZaikoYouhi = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu), FKDef.StockNeedFlag)
+                wGenkaHou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu), FKDef.genmGenkaHou)
 
                 '常に入力が必要
                 SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(1).Dan, .Fld(1).Retu, True)
@@ -53,7 +53,7 @@ Partial Public Class ProductionInputForm
                     End If
                     ' Field 5 is touched only when warehouse use is Ari; otherwise its state stays
                     ' as it was.
-                    If AppGlobals.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then                                '倉庫コード
+                    If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then                                '倉庫コード
                         SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, False)
                     End If
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, False)
@@ -78,22 +78,22 @@ Partial Public Class ProductionInputForm
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(14).Dan, .Fld(14).Retu, True)
                     SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, True)
                     '移動平均の場合入力不可にする
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, wGenkaHou <> AppDefinitions.genmGenkaHou.SoukoMovingAvg)
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, wGenkaHou <> AppDefinitions.genmGenkaHou.SoukoMovingAvg)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu, wGenkaHou <> FKDef.genmGenkaHou.SoukoMovingAvg)
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu, wGenkaHou <> FKDef.genmGenkaHou.SoukoMovingAvg)
 
                     ' Warehouse and lot are reopened only for item "A11"; for other items they
                     ' keep their previous state.
                     If wHinmCd = "A11" Then  '品目コード
 
-                        If AppGlobals.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then                                        '倉庫コード
+                        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then                                        '倉庫コード
                             ' The warehouse opens only when the stock flag is Need.
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, (wZaikoYouhi = AppDefinitions.StockNeedFlag.Need)) '在庫要否が要の場合入力可能
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, (wZaikoYouhi = FKDef.StockNeedFlag.Need)) '在庫要否が要の場合入力可能
                         End If
 
                         ' Lot opens only for a lot-managed item with a non-blank warehouse, read
                         ' at call time, so a warehouse change takes effect only when this runs
                         ' again.
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, (wLotFl = AppDefinitions.genmLotFl.Lot) AndAlso (wSouko.Trim <> ""))
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(7).Dan, .Fld(7).Retu, (wLotFl = FKDef.genmLotFl.Lot) AndAlso (wSouko.Trim <> ""))
                     End If
                 End If
 
@@ -206,9 +206,9 @@ Partial Public Class ProductionInputForm
                     ' else over the quantity box; a zero divisor gives 0 instead of dividing. For
                     ' example, total 12000 over quantity 8 gives 1500 before rounding to
                     ' gKetaTANKA_SYOSU_CALC decimals by KNG_HSU_FL.
-                    wTanka = If(txtJur.Value = 0, 0, CDec(RoundingHelper.COM07_RoundDecimal(m_BdTotal.KIN / txtJur.Value.Value, AppGlobals.gKetaTANKA_SYOSU_CALC, m_Target.KNG_HSU_FL, False)))
+                    wTanka = If(txtJur.Value = 0, 0, CDec(Com07.COM07_RoundDecimal(m_BdTotal.KIN / txtJur.Value.Value, FK01.gKetaTANKA_SYOSU_CALC, m_Target.KNG_HSU_FL, False)))
                 Else
-                    wTanka = If(txtSur.Value = 0, 0, CDec(RoundingHelper.COM07_RoundDecimal(m_BdTotal.KIN / txtSur.Value.Value, AppGlobals.gKetaTANKA_SYOSU_CALC, m_Target.KNG_HSU_FL, False)))
+                    wTanka = If(txtSur.Value = 0, 0, CDec(Com07.COM07_RoundDecimal(m_BdTotal.KIN / txtSur.Value.Value, FK01.gKetaTANKA_SYOSU_CALC, m_Target.KNG_HSU_FL, False)))
                 End If
 
                 ' Amount and unit price are displayed before the range check, so an out-of-range
@@ -298,7 +298,7 @@ Partial Public Class ProductionInputForm
         Try
             ' Rounds to gKetaSUR_SYOSU_CALC decimals; for example 3 × 2.5 gives 7.5. A result
             ' outside ±9,999,999, or a Decimal overflow, yields 0 and a re-entry message.
-            wCalcSur = RoundingHelper.COM07_RoundDecimal(PI_PrdSur * PI_KouseiSur, AppGlobals.gKetaSUR_SYOSU_CALC, RoundingHelper.Com07_RoundKbn.UpDown, False)     '生産数量×構成数量
+            wCalcSur = Com07.COM07_RoundDecimal(PI_PrdSur * PI_KouseiSur, FK01.gKetaSUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)     '生産数量×構成数量
 
             If -9999999D > wCalcSur OrElse wCalcSur > 9999999D Then        'オーバーフロー発生
                 wOF = True
@@ -345,7 +345,7 @@ Partial Public Class ProductionInputForm
             ' Same bounds as AutoCalc_Sur but with no message on overflow. PO_Jur is then 0, the
             ' same as a true zero product, so the result alone does not tell the caller an
             ' overflow happened.
-            wCalcJur = RoundingHelper.COM07_RoundDecimal(PI_PrdSur * PI_KouseiJur, AppGlobals.gKetaJUR_SYOSU_CALC, RoundingHelper.Com07_RoundKbn.UpDown, False)     '生産数量×アルコール度数
+            wCalcJur = Com07.COM07_RoundDecimal(PI_PrdSur * PI_KouseiJur, FK01.gKetaJUR_SYOSU_CALC, Com07.Com07_RoundKbn.UpDown, False)     '生産数量×アルコール度数
 
             If -9999999D > wCalcJur OrElse wCalcJur > 9999999D Then        'オーバーフロー発生
                 wOF = True
@@ -379,7 +379,7 @@ Partial Public Class ProductionInputForm
                              , ByVal PI_Jur As Decimal _
                              , ByVal PI_GTankaFl As String _
                              , ByVal PI_Tanka As Decimal _
-                             , ByVal PI_KngHsuFl As AppDefinitions.genmKngHsuFl _
+                             , ByVal PI_KngHsuFl As FKDef.genmKngHsuFl _
                              , ByRef PO_Kin As Decimal)
         Dim wMsg As String = ""
         Dim wOF As Boolean = False      'オーバーフローフラグ
@@ -389,9 +389,9 @@ Partial Public Class ProductionInputForm
             ' Any flag other than "K" prices by quantity. Amounts round to whole units by
             ' PI_KngHsuFl; for example volume 12.5 × price 300 gives 3750.
             If PI_GTankaFl = "K" Then       '単価区分が純アルコールの場合、単価×数量(純アル量)
-                wCalcKingaku = RoundingHelper.COM07_RoundDecimal(PI_Jur * PI_Tanka, 0, PI_KngHsuFl, True)     '純アル量×単価
+                wCalcKingaku = Com07.COM07_RoundDecimal(PI_Jur * PI_Tanka, 0, PI_KngHsuFl, True)     '純アル量×単価
             Else
-                wCalcKingaku = RoundingHelper.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)     '所要数量×単価
+                wCalcKingaku = Com07.COM07_RoundDecimal(PI_Sur * PI_Tanka, 0, PI_KngHsuFl, True)     '所要数量×単価
             End If
 
             ' ±99,999,999,999 matches the total amount bound in RefreshTotal.

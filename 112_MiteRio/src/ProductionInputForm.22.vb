@@ -3,7 +3,7 @@ Option Explicit On
 Imports System.Text
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " Windows フォーム デザイナで必要です "
 
@@ -35,7 +35,7 @@ Partial Public Class ProductionInputForm
             Dim strTaniNm As String = Me.m_Kanseihin.TANI_NM.Trim
             ' The unit comes from the product master, not the unit combo. An empty quantity box
             ' makes Value.Value throw, and the message is shown in Finally.
-            strBuilder.AppendLine("生産数量：" & Format(Me.txtSur.Value.Value, AppGlobals.gstrFmtSurSyosuDisp) & strTaniNm)
+            strBuilder.AppendLine("生産数量：" & Format(Me.txtSur.Value.Value, FK01.gstrFmtSurSyosuDisp) & strTaniNm)
 
             strBuilder.AppendLine("----------------------------------------------------------------------")
             strBuilder.AppendLine("")

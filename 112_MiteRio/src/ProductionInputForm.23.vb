@@ -6,7 +6,7 @@ Imports SpdComm
 Imports SpdComm2
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数／変数／構造体定義"
 
@@ -72,7 +72,7 @@ Partial Public Class ProductionInputForm
             ' The slip number is required only for a new slip whose numbering method is manual
             ' entry.
             If m_Mode = MyMode.AddDetailInput AndAlso _
-               m_Saiban.SAIBANHOU = AppDefinitions.genmSaibanHou.Nyuryoku Then  '採番方法＝入力の場合
+               m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then  '採番方法＝入力の場合
                 '新規モードで採番方法が入力(画面入力)の時のみ
                 '伝票Noは必須入力
                 If txtDenNo.Text = "" Then
@@ -123,7 +123,7 @@ Partial Public Class ProductionInputForm
                     '2016.12.05
                     If gunyINP_MIN_YMD > m_PrdOld.START_YMD Then
                         PO_FocusCtl = txtStartYmd
-                        PO_ErrMsg = "変更前データの出庫日が入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
+                        PO_ErrMsg = "変更前データの出庫日が入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
                         Exit Try
                     End If
                 End If
@@ -131,7 +131,7 @@ Partial Public Class ProductionInputForm
                     '2016.12.05
                     If m_PrdOld.START_YMD > gunyINP_MAX_YMD Then
                         PO_FocusCtl = txtStartYmd
-                        PO_ErrMsg = "変更前データの出庫日が入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
+                        PO_ErrMsg = "変更前データの出庫日が入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
                         Exit Try
                     End If
                 End If
@@ -140,7 +140,7 @@ Partial Public Class ProductionInputForm
                     '2016.12.05
                     If gunyINP_MIN_YMD > m_PrdOld.END_YMD Then
                         PO_FocusCtl = txtEndYmd
-                        PO_ErrMsg = "変更前データの入庫日が入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
+                        PO_ErrMsg = "変更前データの入庫日が入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")より前のため、変更・削除できません"
                         Exit Try
                     End If
                 End If
@@ -148,7 +148,7 @@ Partial Public Class ProductionInputForm
                     '2016.12.05
                     If m_PrdOld.END_YMD > gunyINP_MAX_YMD Then
                         PO_FocusCtl = txtEndYmd
-                        PO_ErrMsg = "変更前データの入庫日が入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
+                        PO_ErrMsg = "変更前データの入庫日が入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")を超えているため、変更・削除できません"
                         Exit Try
                     End If
                 End If
@@ -193,14 +193,14 @@ Partial Public Class ProductionInputForm
             If Trim(gunyINP_MIN_YMD) <> "" Then
                 If gunyINP_MIN_YMD > txtStartYmd.Text Then
                     PO_FocusCtl = txtStartYmd
-                    PO_ErrMsg = "出庫日には、入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "出庫日には、入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If
             If Trim(gunyINP_MAX_YMD) <> "" Then
                 If txtStartYmd.Text > gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtStartYmd
-                    PO_ErrMsg = "出庫日には、入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "出庫日には、入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If
@@ -208,21 +208,21 @@ Partial Public Class ProductionInputForm
             If Trim(gunyINP_MIN_YMD) <> "" Then
                 If gunyINP_MIN_YMD > txtEndYmd.Text Then
                     PO_FocusCtl = txtEndYmd
-                    PO_ErrMsg = "入庫日には、入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
+                    PO_ErrMsg = "入庫日には、入力可能年月日自(" & ToYMDFormat(gunyINP_MIN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以降の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If
             If Trim(gunyINP_MAX_YMD) <> "" Then
                 If txtEndYmd.Text > gunyINP_MAX_YMD Then
                     PO_FocusCtl = txtEndYmd
-                    PO_ErrMsg = "入庫日には、入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, DateFormatUtil.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
+                    PO_ErrMsg = "入庫日には、入力可能年月日至(" & ToYMDFormat(gunyINP_MAX_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & ")以下の日付のみ入力可能です。"
                     Exit Try
                 End If
             End If
 
             ' A warehouse is required only when warehouse management is on and the finished
             ' product is stock-managed.
-            If gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then '倉庫管理使用
+            If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then '倉庫管理使用
                 '完成品の在庫管理要否が、要の場合に倉庫の入力は必須
                 If m_Kanseihin.ZAIKO_YOUHI = 1 Then
                     ' Tag is expected to hold the warehouse code as a string. A Nothing tag raises
@@ -236,7 +236,7 @@ Partial Public Class ProductionInputForm
             End If
 
             'ロットマスタ使用
-            If m_Kanseihin.LOT_FL = AppDefinitions.genmLotFl.Lot Then
+            If m_Kanseihin.LOT_FL = FKDef.genmLotFl.Lot Then
                 ' A lot number is required only for a lot-managed finished product.
                 If txtLotNo.Text.Trim = "" Then
                     PO_FocusCtl = txtLotNo
@@ -256,7 +256,7 @@ Partial Public Class ProductionInputForm
                     ' checks.
                     If .Bd(w_Lngi_i).DelChk = False Then
                         '伝区マスタ配列添字の取得
-                        Dim w_DenkuIdx As Integer = DenkuData.FK07_GetDenkuIdx(m_Denku, .Bd(w_Lngi_i).DENKU_CD)
+                        Dim w_DenkuIdx As Integer = FK07.FK07_GetDenkuIdx(m_Denku, .Bd(w_Lngi_i).DENKU_CD)
 
                         ' Editability is read from the grid cells. Values in locked cells never
                         ' raise a sign warning.
@@ -277,9 +277,9 @@ Partial Public Class ProductionInputForm
                                 End If
                             Case Else
                         End Select
-                        If gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then '倉庫管理使用
+                        If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then '倉庫管理使用
                             '明細の商品の在庫管理要否が、要の場合に倉庫の入力は必須
-                            If .Bd(w_Lngi_i).Hin_ZAIKO_YOUHI = AppDefinitions.StockNeedFlag.Need Then
+                            If .Bd(w_Lngi_i).Hin_ZAIKO_YOUHI = FKDef.StockNeedFlag.Need Then
                                 ' For stock-managed products only material lines need a warehouse.
                                 ' Other slip types pass with it blank.
                                 If .Bd(w_Lngi_i).SOUKO_CD.Trim = "" Then
@@ -299,7 +299,7 @@ Partial Public Class ProductionInputForm
                         'UPD 2016.04.21
                         Select Case Trim(.Bd(w_Lngi_i).DENKU_CD)
                             Case gc_strDK_ZAI '    As String = "A11"   '材料 
-                                If .Bd(w_Lngi_i).Hin_LOT_FL = AppDefinitions.genmLotFl.Lot Then
+                                If .Bd(w_Lngi_i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                     ' A lot-managed material line with no lot number blocks the
                                     ' save. A filled one goes on to the receipt-date warning.
                                     If .Bd(w_Lngi_i).LOT_NO.Trim = "" Then
@@ -357,14 +357,14 @@ Partial Public Class ProductionInputForm
 
                         ' The stock check needs warehouse management on, a warehouse on the line
                         ' and a nonzero gunyCHECK_ZAIKO. Only material lines are checked.
-                        If gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari AndAlso _
+                        If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso _
                            Trim(.Bd(w_Lngi_i).SOUKO_CD) <> "" AndAlso _
                            gunyCHECK_ZAIKO <> 0 Then
                             '材料の場合のみチェック
                             Select Case Trim(.Bd(w_Lngi_i).DENKU_CD)
                                 Case gc_strDK_ZAI '    As String = "A11"   '材料
                                     'ここで在庫指定チェックを行う
-                                    If .Bd(w_Lngi_i).Hin_LOT_FL = AppDefinitions.genmLotFl.Lot Then
+                                    If .Bd(w_Lngi_i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                         ' Lot-managed products are checked per lot serial, and
                                         ' other products per product code.
                                         w_Result = ZaikoCheckLot(.Bd(w_Lngi_i).SOUKO_CD, .Bd(w_Lngi_i).SOUKO_RM, .Bd(w_Lngi_i).HIN_CD, .Bd(w_Lngi_i).LOT_RENBAN, PO_ErrMsg)
@@ -392,7 +392,7 @@ Partial Public Class ProductionInputForm
                                     ' problem. Any other nonzero setting blocks the save with the
                                     ' check's message at the product cell.
                                     If w_Result <> 0 Then
-                                        If gunyCHECK_ZAIKO = AppDefinitions.genmCheck3Type.Warning Then
+                                        If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                             PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_SYOHIN).Dan
                                             PO_ErrCol = m_SpdInfo.Fld(C_COL_SYOHIN).Retu
 

@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '製品伝票クラス
 
@@ -61,7 +61,7 @@ Partial Public Class ProductionInputForm
                         ' The stock-count setting decides whether weight or quantity is compared
                         ' against the limits.
                         Select Case gunyTANA_SUR_KBN
-                            Case AppDefinitions.genmTanaSurKbn.Jur
+                            Case FKDef.genmTanaSurKbn.Jur
 
                                 sErrMsg = Format(wkZai.JituJur, m_sZaikoSurFormat)
 
@@ -177,7 +177,7 @@ Partial Public Class ProductionInputForm
 
                     Case ERR_OK
                         Select Case gunyTANA_SUR_KBN
-                            Case AppDefinitions.genmTanaSurKbn.Jur
+                            Case FKDef.genmTanaSurKbn.Jur
 
                                 sErrMsg = Format(wkZai.JituJur, m_sZaikoSurFormat)
 
@@ -548,7 +548,7 @@ EXIT_PROC:
                             ' Unless slip numbers are typed by hand, the next number is filled in
                             ' and focus moves to the order number. For manual numbering focus
                             ' returns to the slip number.
-                            If m_Saiban.SAIBANHOU <> AppDefinitions.genmSaibanHou.Nyuryoku Then
+                            If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
                                 If m_BgKousin.Result = bgKousinResult.Ok Then
                                     With txtDenNo
                                         ' Example: saved slip 1234 gives 1235. Modified is reset

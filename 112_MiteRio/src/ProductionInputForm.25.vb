@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "宣言"
 
@@ -37,13 +37,13 @@ Partial Public Class ProductionInputForm
             Me.Enabled = False
 
             '起動パス編集
-            Call Com05.Com05_PathBuild(AppGlobals.gstrExeDirNm, PI_MstExeName, strExePath)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, PI_MstExeName, strExePath)
 
             '引数編集
-            strArg = AppGlobals.gstrKaiCd & " " _
-                & AppGlobals.gstrInpMan & " " _
-                & AppGlobals.gstrTanmatu & " " _
-                & AppGlobals.gstrTanmatuName & " " _
+            strArg = FK01.gstrKaiCd & " " _
+                & FK01.gstrInpMan & " " _
+                & FK01.gstrTanmatu & " " _
+                & FK01.gstrTanmatuName & " " _
                 & 0 & " " _
                 & PI_Cd.Trim
 
@@ -191,7 +191,7 @@ Partial Public Class ProductionInputForm
     Private Function ReadPgHandle(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
         Dim i As Integer = -255
         Dim strSQL As String
-        Dim cErr As CommonDefs.Com01Err
+        Dim cErr As Com01Def.Com01Err
         Dim l_ds As DataSet = Nothing
 
         Try
@@ -210,12 +210,12 @@ Partial Public Class ProductionInputForm
             strSQL += " HWND <> 0 AND "
             ' Single quotes are doubled because the values are pasted into the SQL text.
             strSQL += " PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL += " TANID = '" & Replace(AppGlobals.gstrTanmatu, "'", "''") & "' AND "
-            strSQL += " KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            strSQL += " TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL += " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             l_ds = New DataSet
-            cErr = AppGlobals.gcnnMain.ExecuteAdapter(strSQL, l_ds, "")
+            cErr = FK01.gcnnMain.ExecuteAdapter(strSQL, l_ds, "")
             If cErr <> 0 Then
-                If cErr = CommonDefs.Com01Err.Inv Then
+                If cErr = Com01Def.Com01Err.Inv Then
                     i = 15
                 Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
@@ -403,7 +403,7 @@ Partial Public Class ProductionInputForm
 
             ' The saved size is the one ReadUnyo_Settei reads back under the same "D61" and
             ' "FormFontSize" keys.
-            FK01_WriteUnyoInfo("D61", AppGlobals.gstrInpMan, "FormFontSize", Me.Font.Size, "", True, True, "", "", "", "")
+            FK01_WriteUnyoInfo("D61", FK01.gstrInpMan, "FormFontSize", Me.Font.Size, "", True, True, "", "", "", "")
 
         Catch ex As Exception
 
@@ -432,7 +432,7 @@ Partial Public Class ProductionInputForm
             ' The stored widths are blanked in the ini file under this form's name. The message
             ' above tells the user that the defaults show only after the screen is reopened.
             m_saveSpdWidth = False
-            Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "spdWidth", "")
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", "")
 
         Catch ex As Exception
 
@@ -456,7 +456,7 @@ Partial Public Class ProductionInputForm
 
         Try
             With g_Settei
-                FK01_GetUnyoInfo("D61", AppGlobals.gstrInpMan, "", l_UnyoInfo, strErrMsg, "")
+                FK01_GetUnyoInfo("D61", FK01.gstrInpMan, "", l_UnyoInfo, strErrMsg, "")
 
                 Dim i As Integer
                 ' Only the FormFontSize key is used. Other keys are ignored, and when it is absent
@@ -522,16 +522,16 @@ Partial Public Class ProductionInputForm
                 ' for example "120" sorts after "1000". Row 0 of the descending result is the
                 ' nearest lower number.
                 strSQL.AppendLine("DEN_NO < '" & Replace(strCurDenNo, "'", "''") & "' AND ")
-                strSQL.AppendLine("KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+                strSQL.AppendLine("KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
                 strSQL.AppendLine("ORDER BY ")
                 strSQL.AppendLine("DEN_NO DESC ")
                 dsData = New DataSet
-                Select Case AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, dsData, "")
-                    Case CommonDefs.Com01Err.Ok
+                Select Case FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, dsData, "")
+                    Case Com01Def.Com01Err.Ok
                         strNextDenNo = dsData.Tables(0).Rows(0)("DEN_NO")
                     ' Inv means the query returned no row, so no slip lies beyond the current one
                     ' in this direction. This is reported before any discard prompt.
-                    Case CommonDefs.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strErrMsg = "一番前の伝票です。"
                         Exit Try
                     Case Else
@@ -547,14 +547,14 @@ Partial Public Class ProductionInputForm
                 strSQL.AppendLine("D61_PRD_HD ")
                 strSQL.AppendLine("WHERE ")
                 strSQL.AppendLine("DEN_NO > '" & Replace(strCurDenNo, "'", "''") & "' AND ")
-                strSQL.AppendLine("KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+                strSQL.AppendLine("KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
                 strSQL.AppendLine("ORDER BY ")
                 strSQL.AppendLine("DEN_NO ASC ")
                 dsData = New DataSet
-                Select Case AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, dsData, "")
-                    Case CommonDefs.Com01Err.Ok
+                Select Case FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, dsData, "")
+                    Case Com01Def.Com01Err.Ok
                         strNextDenNo = dsData.Tables(0).Rows(0)("DEN_NO")
-                    Case CommonDefs.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         strErrMsg = "一番後の伝票です。"
                         Exit Try
                     Case Else

@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     Private Structure typKengen
         Dim Syokai As Boolean
         Dim Add As Boolean
@@ -46,12 +46,12 @@ Partial Public Class ProductionInputForm
         Dim JDATA_NO As Integer
         Dim JMEI_SEQ As Integer
         Dim DATA_NO As Integer
-        Dim KNG_HSU_FL As AppDefinitions.genmKngHsuFl
+        Dim KNG_HSU_FL As FKDef.genmKngHsuFl
         Sub Initialize()
             JDATA_NO = 0
             JMEI_SEQ = 0
             DATA_NO = 0
-            KNG_HSU_FL = AppDefinitions.genmKngHsuFl.UpDown
+            KNG_HSU_FL = FKDef.genmKngHsuFl.UpDown
         End Sub
     End Structure
     Private Structure typKjnDate
@@ -159,7 +159,7 @@ Partial Public Class ProductionInputForm
         Dim JMEI_SEQ As Integer
         Dim LINE_NO As Integer
         Dim DENKU_CD As String
-        Dim SYUKKA_FL As AppDefinitions.genmSyukkaFl
+        Dim SYUKKA_FL As FKDef.genmSyukkaFl
         Dim SOUKO_CD As String
         Dim HIN_CD As String
         Dim HIN_NM1 As String
@@ -191,21 +191,21 @@ Partial Public Class ProductionInputForm
         Dim SOUKO_RM As String
         Dim Sou_JIGYOU_CD As String
         Dim HIN_SYU_RM As String
-        Dim HIN_SYU_BNR As AppDefinitions.genmHinSyuBnr
+        Dim HIN_SYU_BNR As FKDef.genmHinSyuBnr
         Dim KAZEI_RM As String
         Dim Hin_HIN_NM As String
         Dim Hin_HIN_NM2 As String
-        Dim Hin_KOUSEI_FL As AppDefinitions.genmKouseiFl
+        Dim Hin_KOUSEI_FL As FKDef.genmKouseiFl
         Dim Hin_JIGYOU_CD As String
-        Dim Hin_LOT_FL As AppDefinitions.genmLotFl
+        Dim Hin_LOT_FL As FKDef.genmLotFl
         Dim Hin_KAZEI_URICD As String
         Dim Hin_KAZEI_SIRCD As String
         Dim Hin_LEAD_TIME As Integer
         Dim Hin_TANI_JUR As Decimal
         Dim Hin_HIRI_SUR As Decimal
         Dim Hin_JUR_TANI_NM As String
-        Dim Hin_ZAIKO_YOUHI As AppDefinitions.StockNeedFlag
-        Dim Hin_GENKA_HOU As AppDefinitions.genmGenkaHou
+        Dim Hin_ZAIKO_YOUHI As FKDef.StockNeedFlag
+        Dim Hin_GENKA_HOU As FKDef.genmGenkaHou
         Public Sub Initialize()
             Hd_JDATA_NO = 0
             Hd_JYU_NO = ""
@@ -213,7 +213,7 @@ Partial Public Class ProductionInputForm
             JMEI_SEQ = 0
             LINE_NO = 0
             DENKU_CD = ""
-            SYUKKA_FL = AppDefinitions.genmSyukkaFl.Mi
+            SYUKKA_FL = FKDef.genmSyukkaFl.Mi
             SOUKO_CD = ""
             HIN_CD = ""
             HIN_NM1 = ""
@@ -245,21 +245,21 @@ Partial Public Class ProductionInputForm
             SOUKO_RM = ""
             Sou_JIGYOU_CD = ""
             HIN_SYU_RM = ""
-            HIN_SYU_BNR = CType(0, AppDefinitions.genmHinSyuBnr)
+            HIN_SYU_BNR = CType(0, FKDef.genmHinSyuBnr)
             KAZEI_RM = ""
             Hin_HIN_NM = ""
             Hin_HIN_NM2 = ""
-            Hin_KOUSEI_FL = AppDefinitions.genmKouseiFl.SetHin
+            Hin_KOUSEI_FL = FKDef.genmKouseiFl.SetHin
             Hin_JIGYOU_CD = ""
-            Hin_LOT_FL = AppDefinitions.genmLotFl.Normal
+            Hin_LOT_FL = FKDef.genmLotFl.Normal
             Hin_KAZEI_URICD = ""
             Hin_KAZEI_SIRCD = ""
             Hin_LEAD_TIME = 0
             Hin_TANI_JUR = 0
             Hin_HIRI_SUR = 0
             Hin_JUR_TANI_NM = ""
-            Hin_ZAIKO_YOUHI = AppDefinitions.StockNeedFlag.NotNeed
-            Hin_GENKA_HOU = AppDefinitions.genmGenkaHou.StandardCost
+            Hin_ZAIKO_YOUHI = FKDef.StockNeedFlag.NotNeed
+            Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
         End Sub
     End Structure
     Private Enum bgKickResult

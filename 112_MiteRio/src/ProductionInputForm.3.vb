@@ -7,7 +7,7 @@ Imports GrapeCity.Win.MaskEdit
 Imports System.ComponentModel
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' When true, the column widths are written to the settings file on close.
@@ -68,12 +68,12 @@ Partial Public Class ProductionInputForm
                 Exit Sub
             End If
             With m_Kengen
-                .Syokai = AppGlobals.FK01_Kengen_CanSyokai(-1)
-                .Add = AppGlobals.FK01_Kengen_CanAdd(-1)
-                .Edit = AppGlobals.FK01_Kengen_CanEdit(-1)
-                .Delete = AppGlobals.FK01_Kengen_CanDelete(-1)
+                .Syokai = FK01.FK01_Kengen_CanSyokai(-1)
+                .Add = FK01.FK01_Kengen_CanAdd(-1)
+                .Edit = FK01.FK01_Kengen_CanEdit(-1)
+                .Delete = FK01.FK01_Kengen_CanDelete(-1)
             End With
-            _productionRecord = New ProductionSlipStore(AppGlobals.gcnnMain)
+            _productionRecord = New ProductionSlipStore(FK01.gcnnMain)
             titleMenu.Visible = True
             SetMyTitleMenu()
         Catch exCatch As Exception
@@ -99,7 +99,7 @@ Partial Public Class ProductionInputForm
         Dim strTmp As String = ""
         Dim bLoadOK As Boolean = False
         Try
-            rtn = AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg)
+            rtn = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg)
             If rtn < 0 Then
                 Exit Try
             End If
@@ -110,7 +110,7 @@ Partial Public Class ProductionInputForm
             ' Saved widths are applied by position. Missing or non-numeric entries keep the design
             ' width, and extra entries are ignored. For example, "80,120,,60," leaves column 2 at
             ' its design width.
-            rtn = Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "spdWidth", strTmp)
+            rtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", strTmp)
             If rtn = 0 Then
                 Dim s() As String
                 s = strTmp.Split(",")
@@ -120,7 +120,7 @@ Partial Public Class ProductionInputForm
                     End If
                 Next
             End If
-            rtn = DenkuData.FK07_SetDenkuLst("A", m_DenkuPrdAll, Nothing, strErrMsg, 1, "", False)
+            rtn = FK07.FK07_SetDenkuLst("A", m_DenkuPrdAll, Nothing, strErrMsg, 1, "", False)
             If rtn <> 0 Then
                 ' Return code 15 gets a specific message about missing master data. Any other
                 ' non-zero code keeps the message from the call.
@@ -129,18 +129,18 @@ Partial Public Class ProductionInputForm
                 End If
                 Exit Try
             End If
-            rtn = DenkuData.FK07_SetHinsyuLst("A", m_Hinsyu, cboEditor_Hinsyu, strErrMsg, "", True)
+            rtn = FK07.FK07_SetHinsyuLst("A", m_Hinsyu, cboEditor_Hinsyu, strErrMsg, "", True)
             ' Only a negative return stops loading, so positive codes from these list loaders are
             ' accepted.
             If rtn < 0 Then
                 Exit Sub
             End If
             _orderName.Initialize()
-            rtn = DenkuData.FK07_SetTaniLst(m_Tani, cboEditor_Tani, strErrMsg, "", True)
+            rtn = FK07.FK07_SetTaniLst(m_Tani, cboEditor_Tani, strErrMsg, "", True)
             If rtn < 0 Then
                 Exit Sub
             End If
-            rtn = DenkuData.FK07_SetBikouLst(m_Bikou, cboEditor_Bikou, strErrMsg, "", True)
+            rtn = FK07.FK07_SetBikouLst(m_Bikou, cboEditor_Bikou, strErrMsg, "", True)
             If rtn < 0 Then
                 Exit Sub
             End If
@@ -149,18 +149,18 @@ Partial Public Class ProductionInputForm
                 .Initialize()
                 ' The server clock, not the local clock, fixes the start-up date. The default slip
                 ' date is that same day.
-                .StartUpSysYmd = AppGlobals.gcnnMain.GetSvrTime(True)
+                .StartUpSysYmd = FK01.gcnnMain.GetSvrTime(True)
                 .DefaultDenYmd = .StartUpSysYmd
             End With
             m_PreVal.Initialize()
             m_GamenKyoka.Initialize()
-            If AppGlobals.gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
-                m_sKnskInitJigyouCd = AppGlobals.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                m_sKnskInitJigyouCd = FK01.gstrInpJigyou
             End If
             With m_Saiban
                 ' Slip numbering is read for the start-up date, so the numbers follow the server's
                 ' date at opening, not the current date.
-                rtn = AppGlobals.FK01_GetSaiban(False, "A",
+                rtn = FK01.FK01_GetSaiban(False, "A",
                                                 m_KjnDate.StartUpSysYmd,
                                                 .SAIBANHOU,
                                                 .DATA_NO,
@@ -200,7 +200,7 @@ Partial Public Class ProductionInputForm
             If rtn <> 0 Then
                 Exit Sub
             End If
-            rtn = Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strTmp)
+            rtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strTmp)
             If rtn = 0 AndAlso IsNumeric(strTmp) Then
                 ' A saved Minimized state is deliberately left alone, so the form opens with its
                 ' default bounds. Maximized ignores the stored position and size.
@@ -209,29 +209,29 @@ Partial Public Class ProductionInputForm
                     Case FormWindowState.Maximized
                         Me.WindowState = FormWindowState.Maximized
                     Case Else
-                        rtn = Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTmp)
+                        rtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTmp)
                         If rtn = 0 AndAlso IsNumeric(strTmp) Then
                             Me.Left = CInt(strTmp)
                         End If
-                        rtn = Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTmp)
+                        rtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTmp)
                         If rtn = 0 AndAlso IsNumeric(strTmp) Then
                             Me.Top = CInt(strTmp)
                         End If
-                        rtn = Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTmp)
+                        rtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTmp)
                         If rtn = 0 AndAlso IsNumeric(strTmp) Then
                             Me.Width = CInt(strTmp)
                         End If
-                        rtn = Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTmp)
+                        rtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTmp)
                         If rtn = 0 AndAlso IsNumeric(strTmp) Then
                             Me.Height = CInt(strTmp)
                         End If
                 End Select
             End If
-            rtn = AppGlobals.FK01_GetKengen(C_HINMST_PGID, AppGlobals.gstrInpMan, _itemMasterPermissionKind, strErrMsg)
+            rtn = FK01.FK01_GetKengen(C_HINMST_PGID, FK01.gstrInpMan, _itemMasterPermissionKind, strErrMsg)
             If rtn <> 0 Then
                 Exit Sub
             End If
-            rtn = AppGlobals.FK01_GetKengen(C_JYUDSP_PGID, AppGlobals.gstrInpMan, m_nKyokaKbn_JyuDsp, strErrMsg)
+            rtn = FK01.FK01_GetKengen(C_JYUDSP_PGID, FK01.gstrInpMan, m_nKyokaKbn_JyuDsp, strErrMsg)
             If rtn <> 0 Then
                 Exit Sub
             End If
@@ -246,13 +246,13 @@ Partial Public Class ProductionInputForm
             ' handle, index 2 must be "即時修正", and index 3 is a number handed to
             ' SetQuickEditDetailMode. This path also needs edit or view rights. Otherwise the
             ' start mode is chosen in priority order: add, then edit or view, then delete.
-            If AppGlobals.gstrAddParam.Length = 4 _
-                AndAlso IsNumeric(AppGlobals.gstrAddParam(1)) _
-                AndAlso AppGlobals.gstrAddParam(2) = "即時修正" _
-                AndAlso IsNumeric(AppGlobals.gstrAddParam(3)) _
+            If FK01.gstrAddParam.Length = 4 _
+                AndAlso IsNumeric(FK01.gstrAddParam(1)) _
+                AndAlso FK01.gstrAddParam(2) = "即時修正" _
+                AndAlso IsNumeric(FK01.gstrAddParam(3)) _
                 AndAlso (m_Kengen.Edit Or m_Kengen.Syokai) Then
-                m_Yobidasimoto_Handle = CInt(AppGlobals.gstrAddParam(1))
-                SetQuickEditDetailMode(CInt(AppGlobals.gstrAddParam(3)), MyMode.EditDetailInput)
+                m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+                SetQuickEditDetailMode(CInt(FK01.gstrAddParam(3)), MyMode.EditDetailInput)
             ElseIf m_Kengen.Add Then
                 SetAddHeaderMode()
             ElseIf (m_Kengen.Edit Or m_Kengen.Syokai) Then
@@ -314,15 +314,15 @@ Partial Public Class ProductionInputForm
         ' Errors while saving state are swallowed so that closing is never blocked by the log or
         ' the settings file.
         Try
-            AppGlobals.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
             FK03Prd.EndSansyo()
             FK03JyuMei.EndSansyo()
 
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
 
             If m_saveSpdWidth Then
                 Dim sWidth As String = ""
@@ -332,13 +332,13 @@ Partial Public Class ProductionInputForm
                     ' read back.
                     sWidth &= Spread.ActiveSheet.Columns(i).Width & ","
                 Next
-                Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "spdWidth", sWidth)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "spdWidth", sWidth)
             End If
 
             ' Non-zero only when the form was opened by another screen. That screen is brought
             ' back to the front.
             If m_Yobidasimoto_Handle <> 0 Then
-                AppGlobals.FK01_FncToTopGamenEx(m_Yobidasimoto_Handle, "")
+                FK01.FK01_FncToTopGamenEx(m_Yobidasimoto_Handle, "")
             End If
         Catch exCatch As Exception
         End Try
@@ -416,7 +416,7 @@ Partial Public Class ProductionInputForm
     End Sub
     Private Sub NrmCtl_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtDenYmd.KeyDown, txtStartYmd.KeyDown, txtEndYmd.KeyDown, txtSur.KeyDown, txtMemo.KeyDown, txtBikou.KeyDown, txtJur.KeyDown, txtKikaku.KeyDown, txtTanka.KeyDown, cboTaniNm.KeyDown, txtSellByYmd.KeyDown
         ' While a drop-down list is open, Enter is left to the list.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Exit Sub
         End If
         Select Case e.KeyCode
@@ -467,7 +467,7 @@ Partial Public Class ProductionInputForm
         End With
     End Sub
     Private Sub cboUnEditableFirstBlank_KeyDown(sender As Object, e As KeyEventArgs) Handles cboEditor_Hinsyu.KeyDown
-        If ControlDefinitions.GetCustomControlIsDroppedDown(sender) Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Exit Sub
         End If
 

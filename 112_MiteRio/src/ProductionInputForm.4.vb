@@ -1,10 +1,10 @@
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 
     ''' <summary>商品マスタ実行ファイル名</summary>
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"
+    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 #End Region
 
 #Region "変数宣言"
@@ -41,7 +41,7 @@ Partial Public Class ProductionInputForm
                                         FK03Prd.genmFK03PrdInitialCond_LogData.OutOfUse, "", False)
 
                 'トップ画面に戻す関数
-                AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If intRtn = 0 Then
                     ' A zero return is taken to mean the list holds at least one record. Only the
@@ -103,7 +103,7 @@ Partial Public Class ProductionInputForm
                                                     FK03Prd.genmFK03PrdInitialCond_LogData.OutOfUse, "", False)
 
                             'トップ画面に戻す関数
-                            AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                            FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                             If intRtn = 0 Then
                                 txtDenNo.Text = typFK03PrdSansyoRec(0).DEN_NO
@@ -306,11 +306,11 @@ Partial Public Class ProductionInputForm
                                                    "", False, FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.Any, _
                                                    FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.Any, _
                                                    "", typFK03JyuMeiSansyoRec, _
-                                                   AppGlobals.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And AppGlobals.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), _
+                                                   FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), _
                                                    "", False, False, "", 0)
 
                     'トップ画面に戻す関数
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     If intRtn = 0 Then
                         '１受注行分の必要情報を読み込む
@@ -428,11 +428,11 @@ Partial Public Class ProductionInputForm
                                                "", False, FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.Any, _
                                                FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.Any, _
                                                "", typFK03JyuMeiSansyoRec, _
-                                               AppGlobals.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And AppGlobals.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), _
+                                               FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), _
                                                txtKanseihinCd.Text.Trim(), True, True, "", 0)
 
                 'トップ画面に戻す関数
-                AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 If intRtn = 0 Then
                     '１受注行分の必要情報を読み込む
@@ -489,7 +489,7 @@ Partial Public Class ProductionInputForm
     ''' <remarks></remarks>
     Private Sub txtKanseihinCd_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtKanseihinCd.DoubleClick
 
-        If AppGlobals.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then
+        If FK01.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then
             ' Item master opens only with use permission. It is started without waiting, so this
             ' screen stays usable.
             KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtKanseihinCd.Text.Trim())
@@ -512,7 +512,7 @@ Partial Public Class ProductionInputForm
 
         Select Case e.KeyCode
             Case Keys.F3        '商品画面呼出
-                If AppGlobals.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then
+                If FK01.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then
                     e.Handled = True
                     KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtKanseihinCd.Text.Trim())
                 End If
@@ -523,9 +523,9 @@ Partial Public Class ProductionInputForm
                 If txtKanseihinCd.ReadOnly = False Then
                     e.Handled = True
                     '保持しておいた元々の商品コードをセット
-                    ItemMaster.gusrFK02_HinCdTop = strOldShncd
-                    If ItemMaster.FK02_Search_Hin(txtKanseihinCd.Text, True, ItemMaster.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, ItemMaster.FK02Hinsyu.Seihin, ItemMaster.FK02HinCategory_HB.Kumitate, "", 0, 0, 0, 0) = 0 Then
-                        With ItemMaster.gusrFK02_Hin
+                    FK02.gusrFK02_HinCdTop = strOldShncd
+                    If FK02.FK02_Search_Hin(txtKanseihinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, FK02.FK02Hinsyu.Seihin, FK02.FK02HinCategory_HB.Kumitate, "", 0, 0, 0, 0) = 0 Then
+                        With FK02.gusrFK02_Hin
                             txtKanseihinCd.Text = .HIN_CD.Trim()
                             txtKanseihinCd.Modified = False
                             lblKanseihinNm.Text = .HIN_NM.Trim() & " " & .HIN_NM2.Trim()
@@ -543,9 +543,9 @@ Partial Public Class ProductionInputForm
                     Call txtKanseihinCd_Validating(sender, Nothing)
                     If Trim(txtKanseihinCd.Text) = "" Then
                         '保持しておいた元々の商品コードをセット
-                        ItemMaster.gusrFK02_HinCdTop = strOldShncd
-                        If ItemMaster.FK02_Search_Hin(txtKanseihinCd.Text, True, ItemMaster.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, ItemMaster.FK02Hinsyu.Seihin, ItemMaster.FK02HinCategory_HB.Kumitate, "", 0, 0, 0, 0) = 0 Then
-                            With ItemMaster.gusrFK02_Hin
+                        FK02.gusrFK02_HinCdTop = strOldShncd
+                        If FK02.FK02_Search_Hin(txtKanseihinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, FK02.FK02Hinsyu.Seihin, FK02.FK02HinCategory_HB.Kumitate, "", 0, 0, 0, 0) = 0 Then
+                            With FK02.gusrFK02_Hin
                                 txtKanseihinCd.Text = .HIN_CD.Trim()
                                 txtKanseihinCd.Modified = False
                                 lblKanseihinNm.Text = .HIN_NM.Trim() & " " & .HIN_NM2.Trim()
@@ -587,9 +587,9 @@ Partial Public Class ProductionInputForm
         If txtKanseihinCd.Text <> "" Then
             ' The typed-code check filters only by product kind. It uses no business code and no
             ' category, unlike the F4 search, so it accepts codes the dialog would not list.
-            If ItemMaster.FK02_Search_Hin(txtKanseihinCd.Text, _
-                                    False, ItemMaster.FK02Siyokbn.SiyoOn, "", "", "", 0, ItemMaster.FK02Hinsyu.Seihin, 0, "", 0, 0, 0, 0) = 0 Then
-                With ItemMaster.gusrFK02_Hin
+            If FK02.FK02_Search_Hin(txtKanseihinCd.Text, _
+                                    False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, FK02.FK02Hinsyu.Seihin, 0, "", 0, 0, 0, 0) = 0 Then
+                With FK02.gusrFK02_Hin
                     txtKanseihinCd.Text = .HIN_CD.Trim()
                     lblKanseihinNm.Text = .HIN_NM.Trim() & " " & .HIN_NM2.Trim()
                 End With    'With ItemMaster.gusrFK02_Hin
@@ -624,15 +624,15 @@ Partial Public Class ProductionInputForm
             Case Keys.F4, Keys.Space        '照会
                 If txtTanCd.ReadOnly = False Then
                     e.Handled = True
-                    If ItemMaster.FK02_Search_Tanto(txtTanCd.Text, True, ItemMaster.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = 0 Then
+                    If FK02.FK02_Search_Tanto(txtTanCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = 0 Then
                         ' The old code is compared before it is overwritten. The update button is
                         ' enabled only when the staff member actually changes.
-                        If txtTanCd.Text <> ItemMaster.gusrFK02_Tanto.TAN_CD Then
+                        If txtTanCd.Text <> FK02.gusrFK02_Tanto.TAN_CD Then
                             ChangeKosinBtnStateToCanUse()
                         End If
 
                         '保持領域にコピー
-                        m_Tanto = ItemMaster.gusrFK02_Tanto
+                        m_Tanto = FK02.gusrFK02_Tanto
                         With m_Tanto
                             txtTanCd.Text = .TAN_CD
                             txtTanCd.Modified = False
@@ -670,9 +670,9 @@ Partial Public Class ProductionInputForm
         If txtTanCd.Text <> "" Then
             ' A typed staff code is checked without the business-code filter that the F4 search
             ' applies.
-            If ItemMaster.FK02_Search_Tanto(txtTanCd.Text, False, ItemMaster.FK02Siyokbn.SiyoOn, "", "") = 0 Then
+            If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "") = 0 Then
                 '保持領域にコピー
-                m_Tanto = ItemMaster.gusrFK02_Tanto
+                m_Tanto = FK02.gusrFK02_Tanto
                 With m_Tanto
                     txtTanCd.Text = .TAN_CD
                     lblTanRm.Text = .TAN_RM

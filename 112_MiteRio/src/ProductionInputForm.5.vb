@@ -5,13 +5,13 @@ Imports FarPoint.Win.Spread
 Imports System.Math
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
     '*** 画面機能に関する物 ***
 
     '*** ﾏｽﾀ保守exe情報 ***
-    Private Const C_HINMST_EXENAME As String = "SeldaFen_M52.exe"                  '商品マスタ保守
+    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"                  '商品マスタ保守
 #End Region
 
 #Region "構造体宣言"
@@ -92,7 +92,7 @@ Partial Public Class ProductionInputForm
                 e.Handled = True
                 ' Lot-managed finished items always pick the warehouse through the warehouse
                 ' search. Other items use the stock box on F4 and the warehouse search on Space.
-                If m_Kanseihin.LOT_FL = AppDefinitions.genmLotFl.Lot Then
+                If m_Kanseihin.LOT_FL = FKDef.genmLotFl.Lot Then
                     '倉庫確定前ならOK
                     If m_PrdOld.LotUriCnt + m_PrdOld.LotNskCnt + m_PrdOld.LotPrdCnt > 0 Then
                         GoTo EndRtn
@@ -101,14 +101,14 @@ Partial Public Class ProductionInputForm
                     ' The current warehouse code in Tag is passed as the search start. A return of
                     ' 0 means a warehouse was chosen; any other result leaves the fields as they
                     ' are.
-                    Select Case ItemMaster.FK02_Search_Souko(CType(txtSoukoRm.Tag, String), True,
-                                                             ItemMaster.FK02Siyokbn.SiyoOn,
+                    Select Case FK02.FK02_Search_Souko(CType(txtSoukoRm.Tag, String), True,
+                                                             FK02.FK02Siyokbn.SiyoOn,
                                                              m_Tanto.JIGYOU_CD, -1)
                         Case 0
                             '指定された倉庫を入力する
-                            If CType(txtSoukoRm.Tag, String) <> ItemMaster.gusrFK02_Souko.SOUKO_CD Then
-                                txtSoukoRm.Tag = ItemMaster.gusrFK02_Souko.SOUKO_CD
-                                txtSoukoRm.Text = ItemMaster.gusrFK02_Souko.SOUKO_RM
+                            If CType(txtSoukoRm.Tag, String) <> FK02.gusrFK02_Souko.SOUKO_CD Then
+                                txtSoukoRm.Tag = FK02.gusrFK02_Souko.SOUKO_CD
+                                txtSoukoRm.Text = FK02.gusrFK02_Souko.SOUKO_RM
                                 '-----ロットＮｏ---
                                 txtLotNo.Text = "" : txtLotNo.Modified = False
                                 lblLotRenban.Text = ""
@@ -121,7 +121,7 @@ Partial Public Class ProductionInputForm
                     ' ZAIKO_YOUHI = 1 is passed as a boolean. The chosen row comes back through
                     ' dataOld.
                     If e.KeyCode = Keys.F4 Then
-                        Dim dataOld As New InventoryDefs.gtypFK13SelData
+                        Dim dataOld As New FK13.gtypFK13SelData
 
                         Select Case ShowZaikoBox(txtKanseihinCd.Text,
                                          CType(txtSoukoRm.Tag, String),
@@ -146,14 +146,14 @@ Partial Public Class ProductionInputForm
                         ' On Space, the search text comes from txtEditorStr_Nm, and the search
                         ' runs only while txtEditorStr_Cd is not read-only.
                         If Not txtEditorStr_Cd.ReadOnly Then
-                            Select Case ItemMaster.FK02_Search_Souko(txtEditorStr_Nm.Text, True,
-                                                               ItemMaster.FK02Siyokbn.SiyoOn,
+                            Select Case FK02.FK02_Search_Souko(txtEditorStr_Nm.Text, True,
+                                                               FK02.FK02Siyokbn.SiyoOn,
                                                                m_Tanto.JIGYOU_CD, -1)
                                 Case 0
                                     '指定された倉庫を入力する
-                                    If CType(txtSoukoRm.Tag, String) <> ItemMaster.gusrFK02_Souko.SOUKO_CD.Trim Then
-                                        txtSoukoRm.Tag = ItemMaster.gusrFK02_Souko.SOUKO_CD.Trim
-                                        txtSoukoRm.Text = ItemMaster.gusrFK02_Souko.SOUKO_RM.Trim
+                                    If CType(txtSoukoRm.Tag, String) <> FK02.gusrFK02_Souko.SOUKO_CD.Trim Then
+                                        txtSoukoRm.Tag = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                        txtSoukoRm.Text = FK02.gusrFK02_Souko.SOUKO_RM.Trim
                                         '----- ロットＮｏ
                                         txtLotNo.Text = "" : txtLotNo.Modified = False
                                         lblLotRenban.Text = ""
@@ -187,7 +187,7 @@ EndRtn:
                 ' Only F4 opens the lot box, and only for lot-managed items.
                 If e.KeyCode <> Keys.Space Then
                     e.Handled = True
-                    If m_Kanseihin.LOT_FL = AppDefinitions.genmLotFl.Lot Then
+                    If m_Kanseihin.LOT_FL = FKDef.genmLotFl.Lot Then
                         ShowLotZaikoBox_for_Hd()
                     End If
                 End If
@@ -233,8 +233,8 @@ EndRtn:
         If Not txtSur.Modified Then GoTo EndRtn
 
         '重量を計算して表示
-        nowData = CDec(RoundingHelper.COM07_RoundDecimal(txtSur.Value.Value * m_Kanseihin.TANI_JUR, 0,
-                                                         CType(m_Target.KNG_HSU_FL, RoundingHelper.Com07_RoundKbn), True))
+        nowData = CDec(Com07.COM07_RoundDecimal(txtSur.Value.Value * m_Kanseihin.TANI_JUR, 0,
+                                                         CType(m_Target.KNG_HSU_FL, Com07.Com07_RoundKbn), True))
         ' This overwrites any weight typed by hand.
         txtJur.Value = nowData
 
@@ -281,11 +281,11 @@ EndRtn:
             ' rounded to a whole number in the same mode. For example weight 28 × 150 = 4200, or
             ' quantity 12 × 150 = 1800. Only a price edit updates KinLabel; quantity and weight
             ' edits do not.
-            nowKin = CDec(RoundingHelper.COM07_RoundDecimal(txtJur.Value.Value * txtTanka.Value.Value, 0,
-                                                            CType(m_Target.KNG_HSU_FL, RoundingHelper.Com07_RoundKbn), True))
+            nowKin = CDec(Com07.COM07_RoundDecimal(txtJur.Value.Value * txtTanka.Value.Value, 0,
+                                                            CType(m_Target.KNG_HSU_FL, Com07.Com07_RoundKbn), True))
         Else
-            nowKin = CDec(RoundingHelper.COM07_RoundDecimal(txtSur.Value.Value * txtTanka.Value.Value, 0,
-                                                            CType(m_Target.KNG_HSU_FL, RoundingHelper.Com07_RoundKbn), True))
+            nowKin = CDec(Com07.COM07_RoundDecimal(txtSur.Value.Value * txtTanka.Value.Value, 0,
+                                                            CType(m_Target.KNG_HSU_FL, Com07.Com07_RoundKbn), True))
         End If
         Call SetNumericLabelText(KinLabel, nowKin)
 
@@ -344,7 +344,7 @@ EndRtn:
     Private Sub txtEditor_KeyDown(sender As Object, e As KeyEventArgs) Handles cboEditor_Tani.KeyDown, cboEditor_Hinsyu.KeyDown, cboEditor_Denku.KeyDown, txtEditorYmd.KeyDown, cboEditor_Bikou.KeyDown
         Dim cmbKahen As Boolean
 
-        cmbKahen = ControlDefinitions.GetCustomControlIsDroppedDown(sender)     'ドロップダウン状態ならば、そのキー操作を優先するため一覧表情報は更新しない
+        cmbKahen = CtlDef.GetCustomControlIsDroppedDown(sender)     'ドロップダウン状態ならば、そのキー操作を優先するため一覧表情報は更新しない
 
         If Not cmbKahen Then
             If Not e.Handled Then
@@ -365,7 +365,7 @@ EndRtn:
         Select Case nowFld
             Case 2  '品番
                 If txtEditorStr_Cd.Text.Trim <> "" Then
-                    If AppGlobals.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then  '商品マスタ保守：起動可能?
+                    If FK01.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then  '商品マスタ保守：起動可能?
                         Call KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtEditorStr_Cd.Text.Trim)
                     End If
                 End If
@@ -401,7 +401,7 @@ EndRtn:
                     Select Case CInt(txtEditorStr_Cd.Tag)
                         Case 2  '品番
                             If txtEditorStr_Cd.Text.Trim <> "" Then
-                                If AppGlobals.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then  '商品マスタ保守：起動可能?
+                                If FK01.FK01_Kengen_CanUse(_itemMasterPermissionKind) Then  '商品マスタ保守：起動可能?
                                     e.Handled = True
                                     Call KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtEditorStr_Cd.Text.Trim)
                                 End If
@@ -414,19 +414,19 @@ EndRtn:
                             If Not txtEditorStr_Cd.ReadOnly Then
                                 e.Handled = True
                                 'WinFormを起動(明細の品番は検索から外す意図)
-                                ItemMaster.gusrFK02_HinCdTop = hinOld
-                                retCD = ItemMaster.FK02_Search_Hin(txtEditorStr_Cd.Text, True,
-                                                                   ItemMaster.FK02Siyokbn.SiyoOn, "", "",
+                                FK02.gusrFK02_HinCdTop = hinOld
+                                retCD = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True,
+                                                                   FK02.FK02Siyokbn.SiyoOn, "", "",
                                                                    m_sKnskInitJigyouCd, 0, 3, 7, "", 0, 0, 0, 0)
                                 Select Case retCD
                                     Case 0
                                         '検索OK(選択された) 変更すべき情報がある場合は
                                         'gusrFK02_Hin の内容を見て情報を使用する
-                                        m_MeisaiInput_Hin = ItemMaster.gusrFK02_Hin
+                                        m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                         ' Modified is raised only around CellUpdateFromEditor and
                                         ' cleared afterwards, so a later Enter does not repeat the
                                         ' lookup at the Enter branch.
-                                        txtEditorStr_Cd.Text = ItemMaster.gusrFK02_Hin.HIN_CD : txtEditorStr_Cd.Modified = True
+                                        txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD : txtEditorStr_Cd.Modified = True
                                         Call CellUpdateFromEditor(Nothing)
                                         txtEditorStr_Cd.Modified = False
                                 End Select
@@ -439,8 +439,8 @@ EndRtn:
                                 Case 1      '在庫区分非対象
                                     If Not txtEditorStr_Cd.ReadOnly Then
                                         e.Handled = True
-                                        retCD = ItemMaster.FK02_Search_Souko(txtEditorStr_Cd.Text, True,
-                                                                             ItemMaster.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
+                                        retCD = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text, True,
+                                                                             FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
                                         Select Case retCD
                                             Case 0
                                                 '検索OK(選択された) 変更すべき情報がある場合は
@@ -450,18 +450,18 @@ EndRtn:
                                                     ' data from an earlier stock box selection stays
                                                     ' with a warehouse picked by plain search.
                                                     .Initialize()
-                                                    .SOUKO_CD = ItemMaster.gusrFK02_Souko.SOUKO_CD.Trim
-                                                    .SOUKO_RM = ItemMaster.gusrFK02_Souko.SOUKO_RM.Trim
-                                                    .Souko_JIGYOU_CD = ItemMaster.gusrFK02_Souko.JIGYOU_CD.Trim
+                                                    .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                                    .SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
+                                                    .Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD.Trim
                                                 End With
-                                                txtEditorStr_Cd.Text = ItemMaster.gusrFK02_Souko.SOUKO_CD : txtEditorStr_Cd.Modified = True
+                                                txtEditorStr_Cd.Text = FK02.gusrFK02_Souko.SOUKO_CD : txtEditorStr_Cd.Modified = True
                                                 Call CellUpdateFromEditor(Nothing)
                                                 txtEditorStr_Cd.Modified = False
                                         End Select
                                     End If
                                 Case Else   '在庫区分対象
                                     If e.KeyCode = Keys.F4 Then
-                                        Dim dataOld As New InventoryDefs.gtypFK13SelData
+                                        Dim dataOld As New FK13.gtypFK13SelData
                                         e.Handled = True
                                         ' Only a return of 0 together with an editable cell
                                         ' replaces the held warehouse.
@@ -474,19 +474,19 @@ EndRtn:
                                         End If
                                     Else
                                         If Not txtEditorStr_Cd.ReadOnly Then
-                                            retCD = ItemMaster.FK02_Search_Souko(txtEditorStr_Cd.Text, True,
-                                                                                 ItemMaster.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
+                                            retCD = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text, True,
+                                                                                 FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
                                             Select Case retCD
                                                 Case 0
                                                     '検索OK(選択された) 変更すべき情報がある場合は
                                                     'gusrFK02_Souko の内容を見て情報を使用する
                                                     With m_MeisaiInput_Souko
                                                         .Initialize()
-                                                        .SOUKO_CD = ItemMaster.gusrFK02_Souko.SOUKO_CD.Trim
-                                                        .SOUKO_RM = ItemMaster.gusrFK02_Souko.SOUKO_RM.Trim
-                                                        .Souko_JIGYOU_CD = ItemMaster.gusrFK02_Souko.JIGYOU_CD.Trim
+                                                        .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                                        .SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
+                                                        .Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD.Trim
                                                     End With
-                                                    txtEditorStr_Cd.Text = ItemMaster.gusrFK02_Souko.SOUKO_CD : txtEditorStr_Cd.Modified = True
+                                                    txtEditorStr_Cd.Text = FK02.gusrFK02_Souko.SOUKO_CD : txtEditorStr_Cd.Modified = True
                                                     Call CellUpdateFromEditor(Nothing)
                                                     txtEditorStr_Cd.Modified = False
                                             End Select
@@ -528,14 +528,14 @@ EndRtn:
                                         ' A typed code is looked up directly without a dialog. An
                                         ' unknown code clears the text, which then opens the
                                         ' dialog below on the same Enter.
-                                        retCD = ItemMaster.FK02_Search_Hin(txtEditorStr_Cd.Text, False,
-                                                                           ItemMaster.FK02Siyokbn.SiyoOn, "", "",
+                                        retCD = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, False,
+                                                                           FK02.FK02Siyokbn.SiyoOn, "", "",
                                                                            "", 0, 3, 0, "", 0, 0, 0, 0)
                                         Select Case retCD
                                             Case 0
                                                 '検索OKだった場合、DBから取得した正しい型を反映しておく
-                                                m_MeisaiInput_Hin = ItemMaster.gusrFK02_Hin
-                                                txtEditorStr_Cd.Text = ItemMaster.gusrFK02_Hin.HIN_CD : txtEditorStr_Cd.Modified = True
+                                                m_MeisaiInput_Hin = FK02.gusrFK02_Hin
+                                                txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD : txtEditorStr_Cd.Modified = True
                                                 Call CellUpdateFromEditor(Nothing)
                                                 txtEditorStr_Cd.Modified = False
                                             Case Else
@@ -551,15 +551,15 @@ EndRtn:
                                 If txtEditorStr_Cd.Text = "" Then
                                     e.Handled = True
                                     'WinFormを起動(明細の品番は検索から外す意図)
-                                    ItemMaster.gusrFK02_HinCdTop = hinOld
-                                    retCD = ItemMaster.FK02_Search_Hin(txtEditorStr_Cd.Text, True, ItemMaster.FK02Siyokbn.SiyoOn, "", "",
+                                    FK02.gusrFK02_HinCdTop = hinOld
+                                    retCD = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "",
                                                                        m_sKnskInitJigyouCd, 0, 3, 7, "", 0, 0, 0, 0)
                                     Select Case retCD
                                         Case 0
                                             '検索OK(選択された) 変更すべき情報がある場合は
                                             'gusrFK02_Hin の内容を見て情報を使用する
-                                            m_MeisaiInput_Hin = ItemMaster.gusrFK02_Hin
-                                            txtEditorStr_Cd.Text = ItemMaster.gusrFK02_Hin.HIN_CD : txtEditorStr_Cd.Modified = True
+                                            m_MeisaiInput_Hin = FK02.gusrFK02_Hin
+                                            txtEditorStr_Cd.Text = FK02.gusrFK02_Hin.HIN_CD : txtEditorStr_Cd.Modified = True
                                             Call CellUpdateFromEditor(Nothing)
                                             txtEditorStr_Cd.Modified = False
                                     End Select
@@ -571,17 +571,17 @@ EndRtn:
                                         ' A typed warehouse code is checked without restricting to
                                         ' the operator's business unit, while the dialog searches
                                         ' pass m_Tanto.JIGYOU_CD.
-                                        retCD = ItemMaster.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False,
-                                                                             ItemMaster.FK02Siyokbn.SiyoOn, "", -1)
+                                        retCD = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False,
+                                                                             FK02.FK02Siyokbn.SiyoOn, "", -1)
                                         Select Case retCD
                                             Case 0
                                                 With m_MeisaiInput_Souko
                                                     .Initialize()
-                                                    .SOUKO_CD = ItemMaster.gusrFK02_Souko.SOUKO_CD.Trim
-                                                    .SOUKO_RM = ItemMaster.gusrFK02_Souko.SOUKO_RM.Trim
-                                                    .Souko_JIGYOU_CD = ItemMaster.gusrFK02_Souko.JIGYOU_CD.Trim
+                                                    .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
+                                                    .SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM.Trim
+                                                    .Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD.Trim
                                                 End With
-                                                txtEditorStr_Cd.Text = ItemMaster.gusrFK02_Souko.SOUKO_CD : txtEditorStr_Cd.Modified = True
+                                                txtEditorStr_Cd.Text = FK02.gusrFK02_Souko.SOUKO_CD : txtEditorStr_Cd.Modified = True
                                                 Call CellUpdateFromEditor(Nothing)
                                                 txtEditorStr_Cd.Modified = False
                                         End Select

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "ファンクションキー制御"
     '----------------------------------------------------------
@@ -358,9 +358,9 @@ Partial Public Class ProductionInputForm
                             ' FncItiranKeyDown.
                             If SpdComm.GetCellValue_String(spd1_Main, LI_NewRowTop + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu) = "A90" Then
 
-                                If ItemMaster.FK02_Search_Tekiyou(Me.txtTekiCd.Text, True) = 0 Then
+                                If FK02.FK02_Search_Tekiyou(Me.txtTekiCd.Text, True) = 0 Then
                                     ' 摘要CDが変わる場合
-                                    If txtTekiCd.Text <> ItemMaster.gusrFK02_Tekiyou.TEKI_CD Then
+                                    If txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
                                         ' 更新ボタン状態セット
                                         ChangeKosinBtnStateToCanUse()
                                     End If
@@ -368,7 +368,7 @@ Partial Public Class ProductionInputForm
                                     EditorUpdateFromCell()
                                     ' The cell receives the two name parts joined with no
                                     ' separator.
-                                    SpdComm.SetCellValue_String(spd1_Main, LI_NewRowTop + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, ItemMaster.gusrFK02_Tekiyou.TEKI_NM1 & ItemMaster.gusrFK02_Tekiyou.TEKI_NM2, True)
+                                    SpdComm.SetCellValue_String(spd1_Main, LI_NewRowTop + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu, FK02.gusrFK02_Tekiyou.TEKI_NM1 & FK02.gusrFK02_Tekiyou.TEKI_NM2, True)
                                 End If
                                 ' Only a plain F4 commits and moves to the next editable cell.
                                 ' With Ctrl, Alt or Shift held, the search result is written but

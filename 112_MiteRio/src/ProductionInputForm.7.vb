@@ -3,7 +3,7 @@ Imports ClassLibrary01.Spd.subMain
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -268,7 +268,7 @@ Partial Public Class ProductionInputForm
 
                         Case fldId.LOT_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = AppDefinitions.genmLotFl.Normal
+                            .ValueAsNewRow = FKDef.genmLotFl.Normal
 
                         Case fldId.JUR_CL
                             .CellStyleNm = C_STYLENAME_JUR
@@ -280,16 +280,16 @@ Partial Public Class ProductionInputForm
 
                         Case fldId.KEEP_KBN
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = AppDefinitions.StockNeedFlag.NotNeed
+                            .ValueAsNewRow = FKDef.StockNeedFlag.NotNeed
 
                         Case fldId.GENKA_HOUHOU
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = AppDefinitions.genmGenkaHou.StandardCost
+                            .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
 
                         Case fldId.KNG_HSU_FL
                             '← 20191230 「D26：全項目の標準金額再計算(GM_HIN_K)」プロシージャ新設に伴い追加
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = AppDefinitions.genmKngHsuFl.Down
+                            .ValueAsNewRow = FKDef.genmKngHsuFl.Down
 
                         Case fldId.MAKER_NM
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -348,7 +348,7 @@ Exit_Function:
             ' too.
             arrCtlNm.Add("cboEditor_Bikou")
 
-            ControlDefinitions.SetShortcuts(Me, GcShortcut1, arrCtlNm.ToArray, False)
+            CtlDef.SetShortcuts(Me, GcShortcut1, arrCtlNm.ToArray, False)
 
 
             iRtn = RTN_OK
@@ -382,12 +382,12 @@ Exit_Function:
             With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' The header cell is found through the field's Dan and Retu, so moving KIKAKU in
                 ' SetSpdInfo moves this title with it.
-                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = AppGlobals.gstrKIKAKU_TITLE
+                spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
 
 
             '使用可否フラグが「使わない」のときは、表示を制限する
-            If AppGlobals.gunyUSE_SOUKO <> AppDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
                 '使用可否フラグが「使う」以外のときは、倉庫の表示を抑止する
                 lblSouko_Title.Visible = False
                 txtSoukoRm.Enabled = False
@@ -407,15 +407,15 @@ Exit_Function:
 
             ' Case Else catches every other value, including an unset one, and uses the quantity
             ' format.
-            Select Case AppGlobals.gunyTANA_SUR_KBN
-                Case AppDefinitions.genmTanaSurKbn.Jur
-                    m_sZaikoSurFormat = AppGlobals.gstrFmtJurSyosuDisp    '重量形式
+            Select Case FK01.gunyTANA_SUR_KBN
+                Case FKDef.genmTanaSurKbn.Jur
+                    m_sZaikoSurFormat = FK01.gstrFmtJurSyosuDisp    '重量形式
 
-                Case AppDefinitions.genmTanaSurKbn.Nagasa
-                    m_sZaikoSurFormat = AppGlobals.gstrFmtNagasaSyosuDisp '長さ形式
+                Case FKDef.genmTanaSurKbn.Nagasa
+                    m_sZaikoSurFormat = FK01.gstrFmtNagasaSyosuDisp '長さ形式
 
                 Case Else
-                    m_sZaikoSurFormat = AppGlobals.gstrFmtSurSyosuDisp    '数量形式
+                    m_sZaikoSurFormat = FK01.gstrFmtSurSyosuDisp    '数量形式
 
             End Select
 
@@ -445,7 +445,7 @@ Exit_Function:
         Dim sKoumokuNm As String
         Dim ireccnt As Integer
         Dim dbRcd As DataSet = Nothing
-        Dim dbRet As CommonDefs.Com01Err
+        Dim dbRet As Com01Def.Com01Err
 
         Try
 
@@ -458,17 +458,17 @@ Exit_Function:
             sSQL = sSQL & "WHERE"
             sSQL = sSQL & " A.DEN_BNR_CD = 'A' AND"
             ' Apostrophes are doubled so the value stays inside the SQL string literal.
-            sSQL = sSQL & " A.TAN_CD = '" & Replace(AppGlobals.gstrInpMan, "'", "''") & "' AND"
+            sSQL = sSQL & " A.TAN_CD = '" & Replace(FK01.gstrInpMan, "'", "''") & "' AND"
             sSQL = sSQL & " A.SIYO_KBN = 1 AND"
-            sSQL = sSQL & " A.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            sSQL = sSQL & " A.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             dbRcd = New DataSet
-            dbRet = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, dbRcd, "")
+            dbRet = FK01.gcnnMain.ExecuteAdapter(sSQL, dbRcd, "")
             Select Case dbRet
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     '項目スキップテーブルをもとにスキップ項目を設定する
 
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     '担当者別の設定がないときは共通の設定を読み込む
                     sSQL = ""
                     sSQL = "SELECT"
@@ -479,15 +479,15 @@ Exit_Function:
                     sSQL = sSQL & " A.DEN_BNR_CD = 'A' AND"
                     sSQL = sSQL & " RTRIM(A.TAN_CD) = '' AND"
                     sSQL = sSQL & " A.SIYO_KBN = 1 AND"
-                    sSQL = sSQL & " A.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+                    sSQL = sSQL & " A.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
                     dbRcd = New DataSet
-                    dbRet = AppGlobals.gcnnMain.ExecuteAdapter(sSQL, dbRcd, "")
+                    dbRet = FK01.gcnnMain.ExecuteAdapter(sSQL, dbRcd, "")
                     Select Case dbRet
-                        Case CommonDefs.Com01Err.Ok
+                        Case Com01Def.Com01Err.Ok
                             '項目スキップテーブルをもとにスキップ項目を設定する
 
-                        Case CommonDefs.Com01Err.Inv
+                        Case Com01Def.Com01Err.Inv
                             iRtn = RTN_OK
                             GoTo Exit_Function
 

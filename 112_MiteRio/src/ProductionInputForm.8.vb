@@ -1,5 +1,5 @@
 Partial Public Class ProductionInputForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コントロールメソッド"
     ''' <summary>
@@ -252,13 +252,13 @@ Partial Public Class ProductionInputForm
                         .Visible = False
                     End With
 
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F5, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F7, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F8, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F9, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F10, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F11, CommonFormBase.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.AddKeyInput  '追加１
 
@@ -270,7 +270,7 @@ Partial Public Class ProductionInputForm
                     LO_Ctl = Me.pnlKey
                     SetChildCtrlEnabled(LO_Ctl, True)
 
-                    If m_Saiban.SAIBANHOU = AppDefinitions.genmSaibanHou.Nyuryoku Then
+                    If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         Me.lblDenNo_Title.Text = "伝票No"
                         Me.txtDenNo.ReadOnly = False
                     Else
@@ -303,15 +303,15 @@ Partial Public Class ProductionInputForm
                         .Visible = False
                     End With
 
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F5, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F7, CommonFormBase.SyoriBtnState.InUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, FRM_COM01_001.SyoriBtnState.InUse)
                     ' In VB True is -1, so negating gives 1 for True and 0 for False. The state is
                     ' the SyoriBtnState member with that value.
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F8, CType(-(m_Kengen.Edit Or m_Kengen.Syokai), CommonFormBase.SyoriBtnState))
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F9, CType(-(m_Kengen.Delete), CommonFormBase.SyoriBtnState))
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F10, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F11, CommonFormBase.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, CType(-(m_Kengen.Edit Or m_Kengen.Syokai), FRM_COM01_001.SyoriBtnState))
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, CType(-(m_Kengen.Delete), FRM_COM01_001.SyoriBtnState))
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.EditKeyInput, MyMode.DeleteKeyInput  '編集１（伝票修正）、削除1（伝票削除）
 
@@ -349,20 +349,20 @@ Partial Public Class ProductionInputForm
                         .Visible = False
                     End With
 
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F5, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F7, CType(-(m_Kengen.Add), CommonFormBase.SyoriBtnState))
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, CType(-(m_Kengen.Add), FRM_COM01_001.SyoriBtnState))
 
                     If PI_Mode = MyMode.EditKeyInput Then
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F8, CommonFormBase.SyoriBtnState.InUse)
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F9, CType(-(m_Kengen.Delete), CommonFormBase.SyoriBtnState))
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, FRM_COM01_001.SyoriBtnState.InUse)
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, CType(-(m_Kengen.Delete), FRM_COM01_001.SyoriBtnState))
                     Else
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F8, CType(-(m_Kengen.Edit Or m_Kengen.Syokai), CommonFormBase.SyoriBtnState))
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F9, CommonFormBase.SyoriBtnState.InUse)
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, CType(-(m_Kengen.Edit Or m_Kengen.Syokai), FRM_COM01_001.SyoriBtnState))
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.InUse)
                     End If
 
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F10, CommonFormBase.SyoriBtnState.OutOfUse)
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F11, CommonFormBase.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.OutOfUse)
 
                 Case MyMode.AddDetailInput, MyMode.EditDetailInput, MyMode.DeleteDetailInput  '追加、編集２
 
@@ -376,7 +376,7 @@ Partial Public Class ProductionInputForm
 
                     ' Re-enables only the slip number, after the key panel was disabled above.
                     ' This happens when numbering is done by input.
-                    If PI_Mode = MyMode.AddDetailInput And m_Saiban.SAIBANHOU = AppDefinitions.genmSaibanHou.Nyuryoku Then
+                    If PI_Mode = MyMode.AddDetailInput And m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                         With Me.txtDenNo
                             .Enabled = True
                             .ReadOnly = False
@@ -415,24 +415,24 @@ Partial Public Class ProductionInputForm
                     End With
 
                     If PI_Mode = MyMode.EditDetailInput Then
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F5, CommonFormBase.SyoriBtnState.OutOfUse)
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     Else
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F5, CType(-(m_GamenKyoka.DbKousin), CommonFormBase.SyoriBtnState))
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, CType(-(m_GamenKyoka.DbKousin), FRM_COM01_001.SyoriBtnState))
                     End If
 
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F6, CommonFormBase.SyoriBtnState.CanUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F6, FRM_COM01_001.SyoriBtnState.CanUse)
                     ' Without negation, CType turns True into -1 and False into 0. This differs
                     ' from the negated form, which yields 1.
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F7, CType(PI_Mode = MyMode.AddDetailInput, CommonFormBase.SyoriBtnState))
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F8, CType(PI_Mode = MyMode.EditDetailInput, CommonFormBase.SyoriBtnState))
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F9, CType(PI_Mode = MyMode.DeleteDetailInput, CommonFormBase.SyoriBtnState))
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F7, CType(PI_Mode = MyMode.AddDetailInput, FRM_COM01_001.SyoriBtnState))
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F8, CType(PI_Mode = MyMode.EditDetailInput, FRM_COM01_001.SyoriBtnState))
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, CType(PI_Mode = MyMode.DeleteDetailInput, FRM_COM01_001.SyoriBtnState))
                     ' F10 is offered only in detail edit, and only with the Add right.
                     If PI_Mode = MyMode.EditDetailInput AndAlso m_Kengen.Add = True Then
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F10, CommonFormBase.SyoriBtnState.CanUse)
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.CanUse)
                     Else
-                        Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F10, CommonFormBase.SyoriBtnState.OutOfUse)
+                        Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, FRM_COM01_001.SyoriBtnState.OutOfUse)
                     End If
-                    Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F11, CommonFormBase.SyoriBtnState.CanUse)
+                    Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, FRM_COM01_001.SyoriBtnState.CanUse)
 
                 ' An unknown mode does not stop the method. The label below is cleared, m_Mode is
                 ' still set, and the message is shown in Finally.
@@ -448,13 +448,13 @@ Partial Public Class ProductionInputForm
                 Select Case PI_Mode
                     Case MyMode.AddKeyInput, MyMode.AddDetailInput
                         .Text = "新規伝票"
-                        .BackColor = AppGlobals.gcolorModeNew
+                        .BackColor = FK01.gcolorModeNew
                     Case MyMode.EditKeyInput, MyMode.EditDetailInput
                         .Text = "伝票修正"
-                        .BackColor = AppGlobals.gcolorModeEdt
+                        .BackColor = FK01.gcolorModeEdt
                     Case MyMode.DeleteKeyInput, MyMode.DeleteDetailInput
                         .Text = "伝票削除"
-                        .BackColor = AppGlobals.gcolorModeDel
+                        .BackColor = FK01.gcolorModeDel
                     Case Else
                         .Text = ""
                         .BackColor = Color.Transparent
@@ -547,7 +547,7 @@ Partial Public Class ProductionInputForm
                 .BackColor = Color.Transparent
             Else
                 .Enabled = False
-                .BackColor = ControlDefinitions.lockedBackColor
+                .BackColor = CtlDef.lockedBackColor
             End If
         End With
 
@@ -623,7 +623,7 @@ Partial Public Class ProductionInputForm
         ' once.
         If m_Mode = MyMode.EditDetailInput AndAlso _
            m_GamenKyoka.DbKousin AndAlso Not btnF5.Enabled AndAlso m_Kengen.Edit Then
-            Call SyoriBtnChg(CommonFormBase.SyoriBtnIdxCom.F5, CommonFormBase.SyoriBtnState.CanUse)
+            Call SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F5, FRM_COM01_001.SyoriBtnState.CanUse)
         End If
     End Sub
 

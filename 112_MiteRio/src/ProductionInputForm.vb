@@ -134,14 +134,14 @@ Partial Public Class ProductionInputForm
     Private m_PrdNew As ProductionSlipStore.ProductionHeader         '現在の画面の状態退避用
 
     'クラス化出来ていない入力項目
-    Private m_Saiban As AppGlobals.typSaiban                     '採番情報
-    Private m_Tanto As ItemMaster.gtypTanto_Rec                  '担当者情報
+    Private m_Saiban As FK01.typSaiban                     '採番情報
+    Private m_Tanto As FK02.gtypTanto_Rec                  '担当者情報
     ''' <summary>
     ''' Arrays declared without bounds are Nothing, not empty, until filled. Reading Length or
     ''' looping over them before that throws NullReferenceException.
     ''' </summary>
-    Private m_DenkuPrdAll() As DenkuData.gtypFK07Denku          '電区情報
-    Private m_Denku() As DenkuData.gtypFK07Denku                '電区情報（製品出荷向け）
+    Private m_DenkuPrdAll() As FK07.gtypFK07Denku          '電区情報
+    Private m_Denku() As FK07.gtypFK07Denku                '電区情報（製品出荷向け）
     ''' <summary>
     ''' This defaults to 0, the first element, until set. It only has meaning once m_Denku has at
     ''' least that many entries.
@@ -150,13 +150,13 @@ Partial Public Class ProductionInputForm
     ''' <summary>
     ''' Like m_Denku, this stays Nothing until filled.
     ''' </summary>
-    Private m_Hinsyu() As DenkuData.gtypFK07Hinsyu
-    Private m_Tani() As DenkuData.gtypFK07Tani
-    Private m_Bikou() As DenkuData.RemarkRecord
+    Private m_Hinsyu() As FK07.gtypFK07Hinsyu
+    Private m_Tani() As FK07.gtypFK07Tani
+    Private m_Bikou() As FK07.RemarkRecord
 
     '行一致（前行コピー）登録用データ
-    Private m_MeisaiInput_Hin As ItemMaster.gtypHin_Rec                 '品名   検索メニューでセットした品名情報
-    Private m_MeisaiInput_Souko As InventoryDefs.gtypFK13SelData           '倉庫   検索メニューでセットした倉庫情報
+    Private m_MeisaiInput_Hin As FK02.gtypHin_Rec                 '品名   検索メニューでセットした品名情報
+    Private m_MeisaiInput_Souko As FK13.gtypFK13SelData           '倉庫   検索メニューでセットした倉庫情報
     Private m_MeisaiInput_LotNo As FK13Lot.LotSelection         'ロット番号   検索メニューでセットしたロット番号
 
     Private m_PreVal As typPreVal
@@ -178,7 +178,7 @@ Partial Public Class ProductionInputForm
     Private _orderName As OrderBodyRecord
 
     '完成品情報
-    Private m_Kanseihin As ItemMaster.gtypHin_Rec
+    Private m_Kanseihin As FK02.gtypHin_Rec
 
     '入力者情報
     Private m_KjnDate As typKjnDate

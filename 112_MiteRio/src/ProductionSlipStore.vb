@@ -9,7 +9,7 @@ Public Class ProductionSlipStore
 
 #Region "スーパークラス等にプロパティでアクセスする"
     Private Const C_CLASS_NAME = "ProductionSlipStore"
-    Private m_Com01 As DatabaseAccess
+    Private m_Com01 As Com01
 #End Region
 
 #Region "クラスメンバー変数"
@@ -318,7 +318,7 @@ Public Class ProductionSlipStore
     ''' コンストラクタ
     ''' </summary>
     ''' <param name="PI_Com01">データベースアクセス</param>
-    Public Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public Sub New(ByRef PI_Com01 As Com01)
         If PI_Com01 Is Nothing Then
             Throw New Exception("ProductionSlipStore初期化エラー  PI_Com01がNothingです")
         End If
@@ -346,7 +346,7 @@ Public Class ProductionSlipStore
         Dim RtnCode As Integer = RTN_OK
         Dim dr As DataRow
         Dim SqlStr As String
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         Try
@@ -375,8 +375,8 @@ Public Class ProductionSlipStore
             '**************************************************
             ds = New DataSet
             ComErr = m_Com01.ExecuteAdapter(SqlStr, ds, "")
-            If ComErr <> CommonDefs.Com01Err.Ok Then
-                If ComErr = CommonDefs.Com01Err.Inv Then
+            If ComErr <> Com01Def.Com01Err.Ok Then
+                If ComErr = Com01Def.Com01Err.Inv Then
                     Return 15
                 Else
                     PO_ErrMsg = "生産データの読み込みに失敗しました。"
@@ -462,7 +462,7 @@ TaiHi_RtnCode:
         Dim Struct As ProductionHeader
         Dim dr As DataRow
         Dim SqlStr As String
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         Try
@@ -492,8 +492,8 @@ TaiHi_RtnCode:
 
             ds = New DataSet
             ComErr = m_Com01.ExecuteAdapter(SqlStr, ds, "")
-            If ComErr <> CommonDefs.Com01Err.Ok Then
-                If ComErr = CommonDefs.Com01Err.Inv Then
+            If ComErr <> Com01Def.Com01Err.Ok Then
+                If ComErr = Com01Def.Com01Err.Inv Then
                     Return 15
                 Else
                     PO_ErrMsg = "生産データの読み込みに失敗しました。"
@@ -610,27 +610,27 @@ TaiHi_RtnCode:
             End If
 
             If .JyuNo_Fr.Trim <> "" Then
-                mSb.AppendLine(" D61.JYU_NO >= '" & DateFormatUtil.Com06_ForSql(.JyuNo_Fr.Trim.PadLeft(9), False) & "' AND ")
+                mSb.AppendLine(" D61.JYU_NO >= '" & Com06.Com06_ForSql(.JyuNo_Fr.Trim.PadLeft(9), False) & "' AND ")
             End If
 
             If .JyuNo_To.Trim <> "" Then
-                mSb.AppendLine(" D61.JYU_NO <= '" & DateFormatUtil.Com06_ForSql(.JyuNo_To.Trim.PadLeft(9), False) & "' AND ")
+                mSb.AppendLine(" D61.JYU_NO <= '" & Com06.Com06_ForSql(.JyuNo_To.Trim.PadLeft(9), False) & "' AND ")
             End If
 
             If .KanseihinCd.Trim <> "" Then
-                mSb.AppendLine(" D61.KANSEIHIN_CD = '" & DateFormatUtil.Com06_ForSql(.KanseihinCd.Trim, False) & "' AND ")
+                mSb.AppendLine(" D61.KANSEIHIN_CD = '" & Com06.Com06_ForSql(.KanseihinCd.Trim, False) & "' AND ")
             End If
 
             If .DenYmd_Fr <> "" Then
-                mSb.AppendLine(" D61.DEN_YMD >= '" & DateFormatUtil.Com06_ForSql(.DenYmd_Fr, False) & "' AND ")
+                mSb.AppendLine(" D61.DEN_YMD >= '" & Com06.Com06_ForSql(.DenYmd_Fr, False) & "' AND ")
             End If
 
             If .DenYmd_To <> "" Then
-                mSb.AppendLine(" D61.DEN_YMD <= '" & DateFormatUtil.Com06_ForSql(.DenYmd_To, False) & "' AND ")
+                mSb.AppendLine(" D61.DEN_YMD <= '" & Com06.Com06_ForSql(.DenYmd_To, False) & "' AND ")
             End If
 
             If .TanCd.Trim <> "" Then
-                mSb.AppendLine(" D61.TAN_CD = '" & DateFormatUtil.Com06_ForSql(.TanCd.Trim, False) & "' AND ")
+                mSb.AppendLine(" D61.TAN_CD = '" & Com06.Com06_ForSql(.TanCd.Trim, False) & "' AND ")
             End If
 
             If .PrdState <> -1 Then
@@ -638,11 +638,11 @@ TaiHi_RtnCode:
             End If
 
             If .SoukoCd.Trim <> "" Then
-                mSb.AppendLine(" D61.SOUKO_CD = '" & DateFormatUtil.Com06_ForSql(.SoukoCd.Trim, False) & "' AND ")
+                mSb.AppendLine(" D61.SOUKO_CD = '" & Com06.Com06_ForSql(.SoukoCd.Trim, False) & "' AND ")
             End If
 
             If .Inpman <> "" Then
-                mSb.AppendLine(" D61.INPMAN = '" & DateFormatUtil.Com06_ForSql(.Inpman, False) & "' AND ")
+                mSb.AppendLine(" D61.INPMAN = '" & Com06.Com06_ForSql(.Inpman, False) & "' AND ")
             End If
 
             mSb.AppendLine(" D61.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -1196,7 +1196,7 @@ TaiHi_RtnCode:
             '**************************************************
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> CommonDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -1311,7 +1311,7 @@ TaiHi_RtnCode:
 
         Dim RtnCode As Integer = RTN_OK
         Dim FncRtn As Integer
-        Dim WK_Saiban As AppGlobals.typSaiban
+        Dim WK_Saiban As FK01.typSaiban
         Dim cmtauto As Boolean = False
 
         Try
@@ -1327,7 +1327,7 @@ TaiHi_RtnCode:
             '**************************************************
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> CommonDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -1553,7 +1553,7 @@ TaiHi_RtnCode:
             '**************************************************
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> CommonDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -1767,7 +1767,7 @@ TaiHi_RtnCode:
             '**************************************************
 
             If PI_CanCommit = True Then
-                If m_Com01.BeginTrans <> CommonDefs.Com01Err.Ok Then
+                If m_Com01.BeginTrans <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
@@ -1909,7 +1909,7 @@ TaiHi_RtnCode:
 
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As String
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         Try
@@ -1937,7 +1937,7 @@ TaiHi_RtnCode:
 
             ds = New DataSet
             ComErr = m_Com01.ExecuteAdapter(SqlStr, ds, "")
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため更新できません。" & vbNewLine &
                              "(受注データヘッダ　データNo[" & PI_DataNo & "])")
                 Exit Try
@@ -1945,9 +1945,9 @@ TaiHi_RtnCode:
 
 
             Select Case ComErr
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'パス
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     RtnCode = RTN_INV
                     PO_ErrMsg = ("対象の受注データは他端末もしくは自端末により削除されています。" & vbNewLine &
                                  "(受注データヘッダ　データNo[" & PI_DataNo & "])")
@@ -2033,7 +2033,7 @@ TaiHi_RtnCode:
 
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As String
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         Try
@@ -2060,16 +2060,16 @@ TaiHi_RtnCode:
 
             ds = New DataSet
             ComErr = m_Com01.ExecuteAdapter(SqlStr, ds, "")
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため更新できません。" & vbNewLine &
                              "(生産データヘッダ　データNo[" & PI_DataNo & "])")
                 Exit Try
             End If
 
             Select Case ComErr
-                Case CommonDefs.Com01Err.Ok
+                Case Com01Def.Com01Err.Ok
                     'パス
-                Case CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
                     RtnCode = RTN_INV
                     PO_ErrMsg = ("対象の生産データは他端末もしくは自端末により削除されています。" & vbNewLine &
                                  "(生産データヘッダ　データNo[" & PI_DataNo & "])")
@@ -2154,7 +2154,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As String
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '******************************************
@@ -2173,11 +2173,11 @@ TaiHi_RtnCode:
             SqlStr &= " KAISYA_CD = '" & PI_KaisyaCd & "' "
 
             ComErr = m_Com01.RunSql(SqlStr, RecCnt)
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine &
                              "(受注データヘッダ　データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 'パス
             Else
                 PO_ErrMsg = ("受注データヘッダの更新に失敗しました。" & vbNewLine &
@@ -2243,7 +2243,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -2301,36 +2301,36 @@ TaiHi_RtnCode:
             SqlStr.AppendLine(" CNTER ")
             SqlStr.AppendLine(") VALUES (")
 
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.KAISYA_CD, False) & "', ")    '会社CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.KAISYA_CD, False) & "', ")    '会社CD
             SqlStr.AppendLine(" " & PI_HdStruct.DATA_NO & ", ")   'データNo
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.SETL_YMD, False) & "', ")    '決済完了日
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.MON_SIMYMD, False) & "', ")    '月締め処理年月日
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.DEN_YMD, False) & "', ")    '伝票日付
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.SETL_YMD, False) & "', ")    '決済完了日
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.MON_SIMYMD, False) & "', ")    '月締め処理年月日
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.DEN_YMD, False) & "', ")    '伝票日付
             SqlStr.AppendLine(" " & PI_HdStruct.DEN_NO & ", ")    '伝票No
             SqlStr.AppendLine(" " & PI_HdStruct.JDATA_NO & ", ")    '受注データNo
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")     '受注No
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")     '受注No
             SqlStr.AppendLine(" " & PI_HdStruct.JMEI_SEQ & ", ")    '受注明細SEQ
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.TAN_CD, False) & "', ")    '担当者CD
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.BUKA_CD, False) & "', ")    '部課CD
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.JIGYOU_CD, False) & "', ")    '事業所CD
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.KANSEIHIN_CD, False) & "', ")    '完成品CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.TAN_CD, False) & "', ")    '担当者CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.BUKA_CD, False) & "', ")    '部課CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.JIGYOU_CD, False) & "', ")    '事業所CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.KANSEIHIN_CD, False) & "', ")    '完成品CD
             SqlStr.AppendLine(" " & PI_HdStruct.LOT_RENBAN & ", ")    'Lot連番
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.LOT_NO, False) & "', ")    'Lot№
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.SELL_BY_YMD, False) & "', ")    '賞味期限
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.SOUKO_CD, False) & "', ")     '倉庫CD
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.G_TANKA_FL, False) & "', ")     '原単価FL
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.LOT_NO, False) & "', ")    'Lot№
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.SELL_BY_YMD, False) & "', ")    '賞味期限
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.SOUKO_CD, False) & "', ")     '倉庫CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.G_TANKA_FL, False) & "', ")     '原単価FL
             SqlStr.AppendLine(" " & PI_HdStruct.SUR & ", ")    '数量
             SqlStr.AppendLine(" " & PI_HdStruct.JUR & ", ")    '重量
             SqlStr.AppendLine(" " & PI_HdStruct.TANKA & ", ")    '単価
             SqlStr.AppendLine(" " & PI_HdStruct.KIN & ", ")    '金額
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.KIKAKU, False) & "', ")   '規格
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.BIKOU, False) & "', ")     '備考
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.TANI_NM, False) & "', ")  '単位名
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_HdStruct.KIKAKU, False) & "', ")   '規格
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_HdStruct.BIKOU, False) & "', ")     '備考
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_HdStruct.TANI_NM, False) & "', ")  '単位名
             SqlStr.AppendLine(" " & PI_HdStruct.PRD_STATE & ", ")    '生産状態
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.YOTEI_YMD, False) & "', ")    '入荷予定日
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.START_YMD, False) & "', ")    '生産開始日
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.END_YMD, False) & "', ")    '生産終了日
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.MEMO, False) & "', ")    'メモ
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.YOTEI_YMD, False) & "', ")    '入荷予定日
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.START_YMD, False) & "', ")    '生産開始日
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.END_YMD, False) & "', ")    '生産終了日
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_HdStruct.MEMO, False) & "', ")    'メモ
             SqlStr.AppendLine(" " & PI_HdStruct.CHECK_FL & ", ")    'チェックフラグ
             SqlStr.AppendLine(" " & PI_HdStruct.DENH_FL & ", ")    '伝票発行フラグ
 
@@ -2346,25 +2346,25 @@ TaiHi_RtnCode:
 
             SqlStr.AppendLine(" " & DtKaisu & ", ")    '行数
             SqlStr.AppendLine(" 'D61', ")    'プログラムID
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(gstrTanmatuName, False) & "', ")    '端末名
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(gstrTanmatuName, False) & "', ")    '端末名
             SqlStr.AppendLine(" '" & PI_MntYmd & "', ")    '登録日時
             SqlStr.AppendLine(" '" & PI_MntYmd & "', ")    '更新日時
             SqlStr.AppendLine(" '" & PI_MntYmd & "', ")    '変更日時
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.INPMAN, False) & "', ")    '入力担当者
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_HdStruct.INPMAN, False) & "', ")    '入力担当者
             SqlStr.AppendLine(" " & 0 & " ")    'カウンター
             SqlStr.AppendLine(") ")
 
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+            If ComErr = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                              "(生産データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.LockErr Then
+            ElseIf ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                              "(生産データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("生産データヘッダの追加に失敗しました。" & vbNewLine &
@@ -2426,7 +2426,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -2441,34 +2441,34 @@ TaiHi_RtnCode:
 
             SqlStr.Length = 0
             SqlStr.AppendLine("UPDATE D61_PRD_HD SET ")
-            SqlStr.AppendLine(" SETL_YMD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.SETL_YMD, False) & "', ")    '決済完了日
-            SqlStr.AppendLine(" MON_SIMYMD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.MON_SIMYMD, False) & "', ")    '月締め処理年月日
-            SqlStr.AppendLine(" DEN_YMD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.DEN_YMD, False) & "', ")    '伝票日付
+            SqlStr.AppendLine(" SETL_YMD = '" & Com06.Com06_ForSql(PI_HdStruct.SETL_YMD, False) & "', ")    '決済完了日
+            SqlStr.AppendLine(" MON_SIMYMD = '" & Com06.Com06_ForSql(PI_HdStruct.MON_SIMYMD, False) & "', ")    '月締め処理年月日
+            SqlStr.AppendLine(" DEN_YMD = '" & Com06.Com06_ForSql(PI_HdStruct.DEN_YMD, False) & "', ")    '伝票日付
             SqlStr.AppendLine(" DEN_NO = " & PI_HdStruct.DEN_NO & ", ")    '伝票No
             SqlStr.AppendLine(" JDATA_NO = " & PI_HdStruct.JDATA_NO & ", ")    '受注データNo
-            SqlStr.AppendLine(" JYU_NO = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")    '受注No
+            SqlStr.AppendLine(" JYU_NO = '" & Com06.Com06_ForSql(PI_HdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")    '受注No
             SqlStr.AppendLine(" JMEI_SEQ = " & PI_HdStruct.JMEI_SEQ & ", ")    '受注明細SEQ
-            SqlStr.AppendLine(" TAN_CD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.TAN_CD, False) & "', ")    '担当者CD
-            SqlStr.AppendLine(" BUKA_CD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.BUKA_CD, False) & "', ")    '部課CD
-            SqlStr.AppendLine(" JIGYOU_CD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.JIGYOU_CD, False) & "', ")    '事業所CD
-            SqlStr.AppendLine(" KANSEIHIN_CD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.KANSEIHIN_CD, False) & "', ")    '完成品CD
+            SqlStr.AppendLine(" TAN_CD = '" & Com06.Com06_ForSql(PI_HdStruct.TAN_CD, False) & "', ")    '担当者CD
+            SqlStr.AppendLine(" BUKA_CD = '" & Com06.Com06_ForSql(PI_HdStruct.BUKA_CD, False) & "', ")    '部課CD
+            SqlStr.AppendLine(" JIGYOU_CD = '" & Com06.Com06_ForSql(PI_HdStruct.JIGYOU_CD, False) & "', ")    '事業所CD
+            SqlStr.AppendLine(" KANSEIHIN_CD = '" & Com06.Com06_ForSql(PI_HdStruct.KANSEIHIN_CD, False) & "', ")    '完成品CD
             SqlStr.AppendLine(" LOT_RENBAN = " & PI_HdStruct.LOT_RENBAN & ", ")    'Lot連番
-            SqlStr.AppendLine(" LOT_NO = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.LOT_NO, False) & "', ")    'Lot№
-            SqlStr.AppendLine(" SELL_BY_YMD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.SELL_BY_YMD, False) & "', ")    '賞味期限
-            SqlStr.AppendLine(" SOUKO_CD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.SOUKO_CD, False) & "', ")     '倉庫CD
-            SqlStr.AppendLine(" G_TANKA_FL = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.G_TANKA_FL, False) & "', ")     '原単価FL
+            SqlStr.AppendLine(" LOT_NO = '" & Com06.Com06_ForSql(PI_HdStruct.LOT_NO, False) & "', ")    'Lot№
+            SqlStr.AppendLine(" SELL_BY_YMD = '" & Com06.Com06_ForSql(PI_HdStruct.SELL_BY_YMD, False) & "', ")    '賞味期限
+            SqlStr.AppendLine(" SOUKO_CD = '" & Com06.Com06_ForSql(PI_HdStruct.SOUKO_CD, False) & "', ")     '倉庫CD
+            SqlStr.AppendLine(" G_TANKA_FL = '" & Com06.Com06_ForSql(PI_HdStruct.G_TANKA_FL, False) & "', ")     '原単価FL
             SqlStr.AppendLine(" SUR = " & PI_HdStruct.SUR & ", ")    '数量
             SqlStr.AppendLine(" JUR = " & PI_HdStruct.JUR & ", ")    '重量
             SqlStr.AppendLine(" TANKA = " & PI_HdStruct.TANKA & ", ")    '単価
             SqlStr.AppendLine(" KIN = " & PI_HdStruct.KIN & ", ")    '金額
-            SqlStr.AppendLine(" KIKAKU = N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.KIKAKU, False) & "', ")    '規格
-            SqlStr.AppendLine(" BIKOU = N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.BIKOU, False) & "', ")    '備考
-            SqlStr.AppendLine(" TANI_NM = N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.TANI_NM, False) & "', ")    '単位名
+            SqlStr.AppendLine(" KIKAKU = N'" & Com06.Com06_ForSql(PI_HdStruct.KIKAKU, False) & "', ")    '規格
+            SqlStr.AppendLine(" BIKOU = N'" & Com06.Com06_ForSql(PI_HdStruct.BIKOU, False) & "', ")    '備考
+            SqlStr.AppendLine(" TANI_NM = N'" & Com06.Com06_ForSql(PI_HdStruct.TANI_NM, False) & "', ")    '単位名
             SqlStr.AppendLine(" PRD_STATE = " & PI_HdStruct.PRD_STATE & ", ")    '生産状態
-            SqlStr.AppendLine(" YOTEI_YMD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.YOTEI_YMD, False) & "', ")    '入荷予定日
-            SqlStr.AppendLine(" START_YMD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.START_YMD, False) & "', ")    '生産開始日
-            SqlStr.AppendLine(" END_YMD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.END_YMD, False) & "', ")    '生産終了日
-            SqlStr.AppendLine(" MEMO = N'" & DateFormatUtil.Com06_ForSql(PI_HdStruct.MEMO, False) & "', ")    'メモ
+            SqlStr.AppendLine(" YOTEI_YMD = '" & Com06.Com06_ForSql(PI_HdStruct.YOTEI_YMD, False) & "', ")    '入荷予定日
+            SqlStr.AppendLine(" START_YMD = '" & Com06.Com06_ForSql(PI_HdStruct.START_YMD, False) & "', ")    '生産開始日
+            SqlStr.AppendLine(" END_YMD = '" & Com06.Com06_ForSql(PI_HdStruct.END_YMD, False) & "', ")    '生産終了日
+            SqlStr.AppendLine(" MEMO = N'" & Com06.Com06_ForSql(PI_HdStruct.MEMO, False) & "', ")    'メモ
             SqlStr.AppendLine(" CHECK_FL = " & PI_HdStruct.CHECK_FL & ", ")    'チェックフラグ
             SqlStr.AppendLine(" DENH_FL = " & PI_HdStruct.DENH_FL & ", ")    '伝票発行フラグ
             Dim DtKaisu As Integer
@@ -2481,21 +2481,21 @@ TaiHi_RtnCode:
             Next
             SqlStr.AppendLine(" LINE_CNT = " & DtKaisu & ", ")    '行数
             SqlStr.AppendLine(" MNT_PG_ID = 'D61', ")    'プログラムID
-            SqlStr.AppendLine(" MNT_PC_NM = N'" & DateFormatUtil.Com06_ForSql(gstrTanmatuName, False) & "', ")    '端末名
+            SqlStr.AppendLine(" MNT_PC_NM = N'" & Com06.Com06_ForSql(gstrTanmatuName, False) & "', ")    '端末名
             SqlStr.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")    '更新日時
             SqlStr.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")    '変更日時
-            SqlStr.AppendLine(" INPMAN = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.INPMAN, False) & "', ")    '入力担当者
+            SqlStr.AppendLine(" INPMAN = '" & Com06.Com06_ForSql(PI_HdStruct.INPMAN, False) & "', ")    '入力担当者
             SqlStr.AppendLine(" CNTER = (CNTER + 1) ")    'カウンター
             SqlStr.AppendLine("WHERE ")
             SqlStr.AppendLine(" DATA_NO = " & PI_HdStruct.DATA_NO & " AND ")    'データNo
-            SqlStr.AppendLine(" KAISYA_CD = '" & DateFormatUtil.Com06_ForSql(PI_HdStruct.KAISYA_CD, False) & "' ")
+            SqlStr.AppendLine(" KAISYA_CD = '" & Com06.Com06_ForSql(PI_HdStruct.KAISYA_CD, False) & "' ")
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine &
                              "(生産データヘッダ　データNo[" & PI_HdStruct.DATA_NO & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("生産データヘッダの更新に失敗しました。" & vbNewLine &
@@ -2563,7 +2563,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -2583,11 +2583,11 @@ TaiHi_RtnCode:
             SqlStr.AppendLine(" KAISYA_CD = '" & PI_KaisyaCd & "' ")
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine &
                              "(生産データヘッダ　データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("生産データヘッダの更新に失敗しました。" & vbNewLine &
@@ -2651,7 +2651,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -2700,27 +2700,27 @@ TaiHi_RtnCode:
             SqlStr.AppendLine(" CNTER ")
             SqlStr.AppendLine(") VALUES (")
 
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_KaisyaCd, False) & "', ")     '会社CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_KaisyaCd, False) & "', ")     '会社CD
             SqlStr.AppendLine(" " & PI_DataNo & ", ")    'データNo
             SqlStr.AppendLine(" " & PI_BdStruct.MEI_SEQ & ", ")    '明細SEQ
             SqlStr.AppendLine(" " & PI_BdStruct.LINE_NO & ", ")    '行No
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.DENKU_CD, False) & "', ")    '伝区
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.DENKU_CD, False) & "', ")    '伝区
             SqlStr.AppendLine(" " & PI_BdStruct.JDATA_NO & ", ")    '受注データNo
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")     '受注No
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")     '受注No
             SqlStr.AppendLine(" " & PI_BdStruct.JMEI_SEQ & ", ")     '受注明細SEQ
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.SOUKO_CD, False) & "', ")    '倉庫CD
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.HIN_CD, False) & "', ")     '品CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.SOUKO_CD, False) & "', ")    '倉庫CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.HIN_CD, False) & "', ")     '品CD
             SqlStr.AppendLine(" " & PI_BdStruct.LOT_RENBAN & ", ")     'Lot連番
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.LOT_NO, False) & "', ")     'Lot№
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.SELL_BY_YMD, False) & "',")     '賞味期限
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.G_TANKA_FL, False) & "',")     '原単価FL
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")    '品名
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")     '規格
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.HIN_SYU_CD, False) & "', ")    '品種CD
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.KAZEI_CD, False) & "', ")     '課税CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.LOT_NO, False) & "', ")     'Lot№
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.SELL_BY_YMD, False) & "',")     '賞味期限
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.G_TANKA_FL, False) & "',")     '原単価FL
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")    '品名
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")     '規格
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.HIN_SYU_CD, False) & "', ")    '品種CD
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.KAZEI_CD, False) & "', ")     '課税CD
             SqlStr.AppendLine(" " & PI_BdStruct.KOUSEI_SUR & ", ")   '構成数量
             SqlStr.AppendLine(" " & PI_BdStruct.SUR & ", ")    '数量
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")    '数量単位名
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")    '数量単位名
 
             If PI_BdStruct.KOUSEI_JUR <= 9999999 Then   '数字オーバー
                 SqlStr.AppendLine(" " & PI_BdStruct.KOUSEI_JUR & ", ")   '構成重量
@@ -2736,26 +2736,26 @@ TaiHi_RtnCode:
 
             SqlStr.AppendLine(" " & PI_BdStruct.TANKA & ", ")    '単価
             SqlStr.AppendLine(" " & PI_BdStruct.KIN & ", ")    '金額
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")    '備考
-            SqlStr.AppendLine(" N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")    '備考2
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")    '備考
+            SqlStr.AppendLine(" N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")    '備考2
             SqlStr.AppendLine(" " & PI_BdStruct.CHECK_MK & ", ")    'チェックマーク
             SqlStr.AppendLine(" '" & PI_MntYmd & "', ")    '登録日時
             SqlStr.AppendLine(" '" & PI_MntYmd & "', ")    '更新日時
             SqlStr.AppendLine(" '" & PI_MntYmd & "', ")    '変更日時
-            SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.INPMAN, False) & "', ")    '入力担当者
+            SqlStr.AppendLine(" '" & Com06.Com06_ForSql(PI_BdStruct.INPMAN, False) & "', ")    '入力担当者
             SqlStr.AppendLine(" " & 0 & " ")    'カウンター
             SqlStr.AppendLine(") ")
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+            If ComErr = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                              "(生産データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.LockErr Then
+            ElseIf ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                              "(生産データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("生産データボディの追加に失敗しました。" & vbNewLine &
@@ -2818,7 +2818,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -2834,23 +2834,23 @@ TaiHi_RtnCode:
             SqlStr.Length = 0
             SqlStr.AppendLine("UPDATE D62_PRD_BD SET ")
             SqlStr.AppendLine(" LINE_NO = " & PI_BdStruct.LINE_NO & ", ")    '行No
-            SqlStr.AppendLine(" DENKU_CD = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.DENKU_CD, False) & "', ")    '伝区
+            SqlStr.AppendLine(" DENKU_CD = '" & Com06.Com06_ForSql(PI_BdStruct.DENKU_CD, False) & "', ")    '伝区
             SqlStr.AppendLine(" JDATA_NO = " & PI_BdStruct.JDATA_NO & ", ")    '受注データNo
-            SqlStr.AppendLine(" JYU_NO = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")     '受注No
+            SqlStr.AppendLine(" JYU_NO = '" & Com06.Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")     '受注No
             SqlStr.AppendLine(" JMEI_SEQ = " & PI_BdStruct.JMEI_SEQ & ", ")    '受注明細SEQ
-            SqlStr.AppendLine(" SOUKO_CD = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.SOUKO_CD, False) & "', ")    '倉庫CD
-            SqlStr.AppendLine(" HIN_CD = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.HIN_CD, False) & "', ")    '品CD
+            SqlStr.AppendLine(" SOUKO_CD = '" & Com06.Com06_ForSql(PI_BdStruct.SOUKO_CD, False) & "', ")    '倉庫CD
+            SqlStr.AppendLine(" HIN_CD = '" & Com06.Com06_ForSql(PI_BdStruct.HIN_CD, False) & "', ")    '品CD
             SqlStr.AppendLine(" LOT_RENBAN = " & PI_BdStruct.LOT_RENBAN & ", ")    'Lot連番
-            SqlStr.AppendLine(" LOT_NO = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.LOT_NO, False) & "', ")    'Lot№
-            SqlStr.AppendLine(" SELL_BY_YMD = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.SELL_BY_YMD, False) & "', ")    '賞味期限
-            SqlStr.AppendLine(" G_TANKA_FL = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.G_TANKA_FL, False) & "', ")      '原単価FL
-            SqlStr.AppendLine(" HIN_NM1 = N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")    '品名
-            SqlStr.AppendLine(" KIKAKU = N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")    '規格
-            SqlStr.AppendLine(" HIN_SYU_CD = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.HIN_SYU_CD, False) & "', ")    '品種CD
-            SqlStr.AppendLine(" KAZEI_CD = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.KAZEI_CD, False) & "', ")    '課税CD
+            SqlStr.AppendLine(" LOT_NO = '" & Com06.Com06_ForSql(PI_BdStruct.LOT_NO, False) & "', ")    'Lot№
+            SqlStr.AppendLine(" SELL_BY_YMD = '" & Com06.Com06_ForSql(PI_BdStruct.SELL_BY_YMD, False) & "', ")    '賞味期限
+            SqlStr.AppendLine(" G_TANKA_FL = '" & Com06.Com06_ForSql(PI_BdStruct.G_TANKA_FL, False) & "', ")      '原単価FL
+            SqlStr.AppendLine(" HIN_NM1 = N'" & Com06.Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")    '品名
+            SqlStr.AppendLine(" KIKAKU = N'" & Com06.Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")    '規格
+            SqlStr.AppendLine(" HIN_SYU_CD = '" & Com06.Com06_ForSql(PI_BdStruct.HIN_SYU_CD, False) & "', ")    '品種CD
+            SqlStr.AppendLine(" KAZEI_CD = '" & Com06.Com06_ForSql(PI_BdStruct.KAZEI_CD, False) & "', ")    '課税CD
             SqlStr.AppendLine(" KOUSEI_SUR = " & PI_BdStruct.KOUSEI_SUR & ", ")    '構成数量
             SqlStr.AppendLine(" SUR = " & PI_BdStruct.SUR & ", ")    '数量
-            SqlStr.AppendLine(" TANI_NM = N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")    '数量単位名
+            SqlStr.AppendLine(" TANI_NM = N'" & Com06.Com06_ForSql(PI_BdStruct.TANI_NM, False) & "', ")    '数量単位名
 
 
             If PI_BdStruct.KOUSEI_JUR <= 9999999 Then   '数字オーバー
@@ -2867,24 +2867,24 @@ TaiHi_RtnCode:
 
             SqlStr.AppendLine(" TANKA = " & PI_BdStruct.TANKA & ", ")    '単価
             SqlStr.AppendLine(" KIN = " & PI_BdStruct.KIN & ", ")    '金額
-            SqlStr.AppendLine(" BIKOU = N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")    '備考
-            SqlStr.AppendLine(" BIKOU2 = N'" & DateFormatUtil.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")    '備考2
+            SqlStr.AppendLine(" BIKOU = N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")    '備考
+            SqlStr.AppendLine(" BIKOU2 = N'" & Com06.Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")    '備考2
             SqlStr.AppendLine(" CHECK_MK = " & PI_BdStruct.CHECK_MK & ", ")    'チェックマーク
             SqlStr.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")    '更新日時
             SqlStr.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")    '変更日時
-            SqlStr.AppendLine(" INPMAN = '" & DateFormatUtil.Com06_ForSql(PI_BdStruct.INPMAN, False) & "', ")    '入力担当者
+            SqlStr.AppendLine(" INPMAN = '" & Com06.Com06_ForSql(PI_BdStruct.INPMAN, False) & "', ")    '入力担当者
             SqlStr.AppendLine(" CNTER = (CNTER + 1) ")    'カウンター
             SqlStr.AppendLine("WHERE ")
             SqlStr.AppendLine(" DATA_NO = " & PI_DataNo & " AND ")    'データNo
             SqlStr.AppendLine(" MEI_SEQ = " & PI_BdStruct.MEI_SEQ & " AND ")    '明細SEQ
-            SqlStr.AppendLine(" KAISYA_CD = '" & DateFormatUtil.Com06_ForSql(PI_KaisyaCd, False) & "' ")  '削除0を条件にしないこと
+            SqlStr.AppendLine(" KAISYA_CD = '" & Com06.Com06_ForSql(PI_KaisyaCd, False) & "' ")  '削除0を条件にしないこと
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、更新処理ができませんでした。" & vbNewLine &
                              "(生産データボディ　データNo[" & PI_DataNo & "]　明細SEQ[" & PI_BdStruct.MEI_SEQ & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("生産データボディの更新に失敗しました。" & vbNewLine &
@@ -2953,7 +2953,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -2978,7 +2978,7 @@ TaiHi_RtnCode:
             SqlStr.AppendLine(" KAISYA_CD = '" & PI_KaisyaCd & "' ")
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
 
                 If PI_MeiSeq <> -1 Then
@@ -2989,7 +2989,7 @@ TaiHi_RtnCode:
                                   "(生産データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て])")
                 End If
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = "生産データボディの更新に失敗しました。"
@@ -3059,7 +3059,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -3174,15 +3174,15 @@ TaiHi_RtnCode:
 
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+            If ComErr = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                              "(生産履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.LockErr Then
+            ElseIf ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                              "(生産履歴データヘッダ　データNo[" & PI_DataNo & "]　更新日時[" & PI_MntYmd & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("生産履歴データヘッダの追加に失敗しました。" & vbNewLine &
@@ -3245,7 +3245,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -3341,15 +3341,15 @@ TaiHi_RtnCode:
             SqlStr.AppendLine(" D62.KAISYA_CD = '" & PI_KaisyaCd & "' ")
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+            If ComErr = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                              "(生産履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.LockErr Then
+            ElseIf ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                              "(生産履歴データボディ　データNo[" & PI_DataNo & "]　明細SEQ[全て]　更新日時[" & PI_MntYmd & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("生産履歴データボディの追加に失敗しました。" & vbNewLine &
@@ -3404,7 +3404,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -3527,15 +3527,15 @@ TaiHi_RtnCode:
 
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+            If ComErr = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                              "(倉庫商品累計　生産データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.LockErr Then
+            ElseIf ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                              "(倉庫商品累計　生産データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("倉庫商品累計の追加に失敗しました。" & vbNewLine &
@@ -3586,7 +3586,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -3678,15 +3678,15 @@ TaiHi_RtnCode:
 
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+            If ComErr = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                              "(倉庫商品累計　生産データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.LockErr Then
+            ElseIf ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = ("他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                              "(倉庫商品累計　生産データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = ("倉庫商品累計の追加に失敗しました。" & vbNewLine &
@@ -3738,7 +3738,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As String
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -3759,12 +3759,12 @@ TaiHi_RtnCode:
             SqlStr &= " KAISYA_CD = '" & PI_KaisyaCd & "' "
 
             ComErr = m_Com01.RunSql(SqlStr, RecCnt)
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= (vbNewLine &
                               "(倉庫商品累計　生産データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = "倉庫商品累計の更新に失敗しました。"
@@ -3870,7 +3870,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
         Dim ds As DataSet
 
         Dim WK_ORG_LOT_RENBAN As String = ""         '元Lot連番
@@ -3906,7 +3906,7 @@ TaiHi_RtnCode:
             ComErr = m_Com01.ExecuteAdapter(SqlStr.ToString(), ds, "D62")
 
             Select Case ComErr
-                Case CommonDefs.Com01Err.Ok, CommonDefs.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     For i As Integer = 0 To ds.Tables("D62").Rows.Count - 1
 
                         WK_ORG_LOT_RENBAN = WK_ORG_LOT_RENBAN & CStr(ds.Tables("D62").Rows(i).Item("ORG_LOT_RENBAN")).Trim()
@@ -3961,9 +3961,9 @@ TaiHi_RtnCode:
 
                     ComErr = m_Com01.ExecuteAdapter(SqlStr.ToString(), ds, "D61")
 
-                    If ComErr <> CommonDefs.Com01Err.Ok Then
+                    If ComErr <> Com01Def.Com01Err.Ok Then
 
-                        If ComErr = CommonDefs.Com01Err.Inv Then
+                        If ComErr = Com01Def.Com01Err.Inv Then
                             Return 0
                         Else
                             PO_ErrMsg = "データの読み込みに失敗しました(LOT管理テーブル更新用完成品ﾃﾞｰﾀ)"
@@ -4017,37 +4017,37 @@ TaiHi_RtnCode:
                     SqlStr.AppendLine("INPMAN ")
                     SqlStr.AppendLine(")VALUES( ")
 
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.KAISYA_CD, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.KAISYA_CD, False) & "', ")
                     SqlStr.AppendLine(R33_DT.LOT_RENBAN & ", ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.ORG_LOT_RENBAN, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.DEN_BNR_CD, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.ORG_LOT_RENBAN, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.DEN_BNR_CD, False) & "', ")
                     SqlStr.AppendLine(R33_DT.DATA_NO & ", ")
                     SqlStr.AppendLine(R33_DT.MEI_SEQ & ", ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.LOT_NO, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.LOT_IN_YMD, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.G_TANKA_FL, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.KIKAKU, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.BIKOU, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.BIKOU2, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.SELL_BY_YMD, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.SUR_TANI_NM, False) & "', ")
-                    SqlStr.AppendLine("'" & DateFormatUtil.Com06_ForSql(R33_DT.JUR_TANI_NM, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.LOT_NO, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.LOT_IN_YMD, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.G_TANKA_FL, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.KIKAKU, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.BIKOU, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.BIKOU2, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.SELL_BY_YMD, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.SUR_TANI_NM, False) & "', ")
+                    SqlStr.AppendLine("'" & Com06.Com06_ForSql(R33_DT.JUR_TANI_NM, False) & "', ")
                     SqlStr.AppendLine(R33_DT.LOT_GENTANKA_SUR & ", ")
                     SqlStr.AppendLine(R33_DT.LOT_GENTANKA_JUR & ", ")
                     SqlStr.AppendLine(" '" & PI_MntYmd & "', ")
                     SqlStr.AppendLine(" '" & PI_MntYmd & "', ")
-                    SqlStr.AppendLine(" '" & DateFormatUtil.Com06_ForSql(R33_DT.INPMAN, False) & "') ")
+                    SqlStr.AppendLine(" '" & Com06.Com06_ForSql(R33_DT.INPMAN, False) & "') ")
 
                     ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-                    If ComErr = CommonDefs.Com01Err.PrKeyErr Then
+                    If ComErr = Com01Def.Com01Err.PrKeyErr Then
                         PO_ErrMsg = ("他端末もしくは自端末で同じ主キーをもつデータが登録されたため登録できませんでした。" & vbNewLine &
                                      "(Lot管理ﾃｰﾌﾞﾙ　生産データNo[" & PI_DataNo & "])")
                         Exit Try
-                    ElseIf ComErr = CommonDefs.Com01Err.LockErr Then
+                    ElseIf ComErr = Com01Def.Com01Err.LockErr Then
                         PO_ErrMsg = ("他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbNewLine &
                                      "(Lot管理ﾃｰﾌﾞﾙ　生産データNo[" & PI_DataNo & "])")
                         Exit Try
-                    ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+                    ElseIf ComErr = Com01Def.Com01Err.Ok Then
                         '成功
                     Else
                         PO_ErrMsg = ("在庫管理テーブルの追加に失敗しました。" & vbNewLine &
@@ -4099,7 +4099,7 @@ TaiHi_RtnCode:
         Dim RtnCode As Integer = RTN_OK
         Dim SqlStr As New Text.StringBuilder()
         Dim RecCnt As Integer
-        Dim ComErr As CommonDefs.Com01Err
+        Dim ComErr As Com01Def.Com01Err
 
         Try
             '**************************************************
@@ -4121,12 +4121,12 @@ TaiHi_RtnCode:
 
 
             ComErr = m_Com01.RunSql(SqlStr.ToString(), RecCnt)
-            If ComErr = CommonDefs.Com01Err.LockErr Then
+            If ComErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg &= (vbNewLine &
                               "(Lot管理ﾃｰﾌﾞﾙ　仕入データNo[" & PI_DataNo & "])")
                 Exit Try
-            ElseIf ComErr = CommonDefs.Com01Err.Ok Then
+            ElseIf ComErr = Com01Def.Com01Err.Ok Then
                 '成功
             Else
                 PO_ErrMsg = "倉(Lot管理ﾃｰﾌﾞﾙの削除に失敗しました。"

@@ -90,7 +90,7 @@ Public Class FRM_DL02_001
             Me.pnl1.Dock = DockStyle.Fill
 
             'INIファイル読み込み
-            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And Not strWork = "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWork) = 0 And Not strWork = "" Then
 
                 ' CStr on an enum gives its number, for example "2" for Maximized. This matches
                 ' the format FormClosing writes.
@@ -99,23 +99,23 @@ Public Class FRM_DL02_001
                 ElseIf strWork = CStr(FormWindowState.Normal) Then
                 Else
                     '通常表示の際
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And Not strWork = "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And Not strWork = "" Then
                         Me.Width = CType(strWork, Integer)
                     End If
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And Not strWork = "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWork) = 0 And Not strWork = "" Then
                         Me.Height = CType(strWork, Integer)
                     End If
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And Not strWork = "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWork) = 0 And Not strWork = "" Then
                         Me.Top = CType(strWork, Integer)
                     End If
-                    If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And Not strWork = "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWork) = 0 And Not strWork = "" Then
                         Me.Left = CType(strWork, Integer)
                     End If
                 End If
             End If
 
             '印刷プレビューするかのチェック
-            If Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strWork) = 0 And strWork = "0" Then
                 ' Only an explicit "0" turns preview off; a missing key leaves it on.
                 Me.chkPreview.Checked = False
             Else
@@ -124,7 +124,7 @@ Public Class FRM_DL02_001
 
             ' Both documents come from this one workbook, on the sheets named by
             ' C_XLS_SHEET_NM_SYUKKA and C_XLS_SHEET_NM_SYUKKA_SOUKO.
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppGlobals.gstrPgID & "_" & AppGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
             'チェックの設定
             m_chkInsatuOn(0) = chkInsatuSyukka
             ' Index 0 is the standard document and index 1 the warehouse document. ReadIni,
@@ -183,16 +183,16 @@ Public Class FRM_DL02_001
 
         Try
             'アクティブ中PGとする
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, StrMsg) < 0 Then Exit Try
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, StrMsg) < 0 Then Exit Try
 
             'ショートカットキー設定
             CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '即伝なら
-            If AppGlobals.gstrAddParam.Length > 3 AndAlso AppGlobals.gstrAddParam(2) = "受注即伝" Then
+            If FK01.gstrAddParam.Length > 3 AndAlso FK01.gstrAddParam(2) = "受注即伝" Then
                 ' Direct-issue mode uses parameter 2 for the mode and parameter 3 for the order
                 ' data number, so at least four parameters are required.
-                If AppGlobals.gstrAddParam(3).Trim = "" Then
+                If FK01.gstrAddParam(3).Trim = "" Then
                     StrMsg = "即伝発行する受注データNoが指定されていません"
                     Exit Try
                 End If
@@ -204,7 +204,7 @@ Public Class FRM_DL02_001
                 m_sokuden = True
                 Me.Visible = False
 
-                m_Joken.JDataNo = AppGlobals.gstrAddParam(3)
+                m_Joken.JDataNo = FK01.gstrAddParam(3)
                 ' All issue statuses are searched, so an order that was already issued is still
                 ' found and printed again.
                 Me.rdoHakkoAll.Checked = True
@@ -245,18 +245,18 @@ Public Class FRM_DL02_001
     Private Sub FRM_DL02_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         '操作ログ書込み
-        AppGlobals.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         '終了時サイズ・位置等を保存
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CType(Me.WindowState, Integer)))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CType(Me.WindowState, Integer)))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
         If Me.chkPreview.Checked Then
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
         ' WriteIni stores SokudenPreviewOn and the two document checkboxes; the Preview key is
         ' written above.
@@ -387,7 +387,7 @@ Public Class FRM_DL02_001
                     strHakko = "未発行"
             End Select
             '操作ログ書込み
-            AppGlobals.FK01_WriteOpeLog("検索", "発行区分: " & strHakko & ", " & _
+            FK01.FK01_WriteOpeLog("検索", "発行区分: " & strHakko & ", " & _
                                   "更新日: " & txtChgYmdFr.Text & " ～ " & txtChgYmdTo.Text)
 
 
@@ -445,7 +445,7 @@ Public Class FRM_DL02_001
             '件数をコントロール
             If m_frmSyori IsNot Nothing Then
                 If m_sokuden = False Then
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, strMsg)
+                    FK01.FK01_FncToTopGamen(Me.Handle, strMsg)
                 End If
 
                 m_frmSyori.Close()
@@ -476,7 +476,7 @@ Public Class FRM_DL02_001
             Try
                 If m_frmSyori IsNot Nothing Then
                     If m_sokuden = False Then
-                        AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                        FK01.FK01_FncToTopGamen(Me.Handle, "")
                     End If
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -655,12 +655,12 @@ Public Class FRM_DL02_001
 
                     Dim dr As DataRow = m_dtDenpyo.Rows(i)
                     '納期
-                    .Cells(i, enmCol.NoukiYmd).Text = CommonFormatter.Com06_DayFmt(dr.Item("NOUKI_YMD").ToString)
+                    .Cells(i, enmCol.NoukiYmd).Text = Com06.Com06_DayFmt(dr.Item("NOUKI_YMD").ToString)
                     '受注No
                     .Cells(i, enmCol.JyuNo).Text = dr.Item("JYU_NO").ToString
 
                     '伝票日付
-                    .Cells(i, enmCol.DenYmd).Text = CommonFormatter.Com06_DayFmt(dr.Item("DEN_YMD").ToString)
+                    .Cells(i, enmCol.DenYmd).Text = Com06.Com06_DayFmt(dr.Item("DEN_YMD").ToString)
 
                     '得意先名１
                     .Cells(i, enmCol.TokskNm1).Text = dr.Item("TOKSK_NM1").ToString
@@ -822,9 +822,9 @@ Public Class FRM_DL02_001
 
             '===========================
             'テンプレートの存在チェック
-            If Com05.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 strMsg = "デザインファイルがありません" & vbCrLf & _
-                         "(" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                         "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
             '============================
@@ -860,7 +860,7 @@ Public Class FRM_DL02_001
             If OrderSlipQueries.GetData_Meisai(m_ds, strMsg) < 0 Then Exit Try
 
             '操作ログ書込み
-            AppGlobals.FK01_WriteOpeLog("発行", "1行目の受注No: " & CStr(m_dtMeisai.Rows(0).Item("JYU_NO")).Trim() & ", " & _
+            FK01.FK01_WriteOpeLog("発行", "1行目の受注No: " & CStr(m_dtMeisai.Rows(0).Item("JYU_NO")).Trim() & ", " & _
                                   "指定伝票件数: " & CStr(m_dtPrintOn.Rows.Count))
 
             'まず出荷指示書を帳票出力する--------------------------------------
@@ -878,14 +878,14 @@ Public Class FRM_DL02_001
                     m_nowDocNm = strRepNm(idx)
 
                     'デフォルトプリンタの設定(処理停止)
-                    AppGlobals.FK01_SetDefaultPrinter(strPrinterNm(idx))
+                    FK01.FK01_SetDefaultPrinter(strPrinterNm(idx))
 
                     If chkInsatuSyukka.Checked = True Then
                         '以下を出力処理
 
                         If PrintData(strMsg) < 0 Then Exit Try
 
-                        Dim frm As New FRM_COM01_Preview(m_nowDocNm, AppGlobals.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(idx))
+                        Dim frm As New FRM_COM01_Preview(m_nowDocNm, FK01.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(idx))
                         '-----
                         frm.SetDocument(Me.XlsxReport1.GetDocument(m_nowDocNm))
                         '----------------------------------
@@ -918,11 +918,11 @@ Public Class FRM_DL02_001
                 m_nowDocNm = strRepNm(1)
 
                 'デフォルトプリンタの設定(処理停止)
-                AppGlobals.FK01_SetDefaultPrinter(strPrinterNm(0))
+                FK01.FK01_SetDefaultPrinter(strPrinterNm(0))
 
                 If PrintData_Souko(strMsg) < 0 Then Exit Try
 
-                Dim frm2 As New FRM_COM01_Preview(m_nowDocNm, AppGlobals.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(0))
+                Dim frm2 As New FRM_COM01_Preview(m_nowDocNm, FK01.gstrMyTmpDirNm & "\" & m_nowDocNm, strPrinterNm(0))
                 '-----
                 frm2.SetDocument(Me.XlsxReport1.GetDocument(m_nowDocNm))
                 '----------------------------------
@@ -944,12 +944,12 @@ Public Class FRM_DL02_001
         Finally
 
             'デフォルトプリンタに再設定
-            AppGlobals.FK01_SetDefaultPrinter(AppGlobals.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
             Try
                 If m_frmSyori IsNot Nothing Then
                     If m_sokuden = False Then
-                        AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                        FK01.FK01_FncToTopGamen(Me.Handle, "")
                     End If
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -990,7 +990,7 @@ Public Class FRM_DL02_001
 
                 'プリンタ選択確認
                 '前回使用したプリンタがあれば取得しておく
-                Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(i), zenkaiPrinterNm)
+                Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyPrinterNm(i), zenkaiPrinterNm)
 
 
                 '前回使ったプリンタ名がある時は、ネットワークの使用前提でネット対応したプリンタ名に変換
@@ -1052,7 +1052,7 @@ Public Class FRM_DL02_001
             m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中　　" & m_nowDocNm})
             m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
             With Me.XlsxReport1
-                .FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
                 '帳票出力処理スタート
                 .Report.Start(ReportMode.Immediate, m_nowDocNm)
                 .Report.File()
@@ -1081,7 +1081,7 @@ Public Class FRM_DL02_001
             End With
             If m_frmSyori IsNot Nothing Then
                 If m_sokuden = False Then
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+                    FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
                 End If
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
@@ -1136,7 +1136,7 @@ Public Class FRM_DL02_001
                     Dim dr As DataRow = drs(i)
                     ' Lines at or above gunyTAX_LAST_LINE_NO are skipped before the count is
                     ' raised, so they take no slot on the page.
-                    If CInt(dr.Item("LINE_NO")) >= AppGlobals.gunyTAX_LAST_LINE_NO OrElse CInt(dr.Item("LINE_NO")) >= AppGlobals.gunyTAX_LAST_LINE_NO Then
+                    If CInt(dr.Item("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO OrElse CInt(dr.Item("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                         Continue For
                     End If
 
@@ -1160,7 +1160,7 @@ Public Class FRM_DL02_001
                         End If
                     End If
                     '（品名２タイトル）
-                    .Cell("**品名２タイトル").Value = AppGlobals.gstrKIKAKU_TITLE
+                    .Cell("**品名２タイトル").Value = FK01.gstrKIKAKU_TITLE
 
                     '商品コード
                     .Cell("**商品コード", 0, intTopRow).Value = CType(dr.Item("HIN_CD"), String)
@@ -1185,11 +1185,11 @@ Public Class FRM_DL02_001
                         .Cell("**ロットNo", 0, intTopRow).Value = CType(dr.Item("LOT_NO"), String)
 
                         '賞味期限
-                        .Cell("**賞味期限", 0, intTopRow).Value = CommonFormatter.ToYMDFormat(CStr(dr.Item("SELL_BY_YMD")),
-                                                                        CommonFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        .Cell("**賞味期限", 0, intTopRow).Value = Com06.ToYMDFormat(CStr(dr.Item("SELL_BY_YMD")),
+                                                                        Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                         '明細納期
-                        .Cell("**明細納期", 0, intTopRow).Value = CommonFormatter.ToYMDFormat(CStr(dr.Item("MEI_NOUKI_YMD")),
-                                                                        CommonFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                        .Cell("**明細納期", 0, intTopRow).Value = Com06.ToYMDFormat(CStr(dr.Item("MEI_NOUKI_YMD")),
+                                                                        Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                         '倉庫略名
                         .Cell("**倉庫略名", 0, intTopRow).Value = CType(dr.Item("SOUKO_RM"), String)
@@ -1210,14 +1210,14 @@ Public Class FRM_DL02_001
                         If CType(dr.Item("SUR"), Decimal) <> 0 Then
                             ' Quantity and unit stay blank when SUR is 0. gKetaSUR_SYOSU_DISP sets
                             ' the decimals and SurInjiDecZero how a zero fraction is shown.
-                            .Cell("**数量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("SUR"), Decimal), AppGlobals.gKetaSUR_SYOSU_DISP, m_Joken.SurInjiDecZero)
+                            .Cell("**数量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("SUR"), Decimal), FK01.gKetaSUR_SYOSU_DISP, m_Joken.SurInjiDecZero)
                             .Cell("**単位", 0, intTopRow).Value = CType(dr.Item("TANI_NM"), String)
                         End If
 
                         If CType(dr.Item("JUR"), Decimal) <> 0 Then
                             ' Weight and its unit stay blank when JUR is 0, under the same decimal
                             ' rules as quantity.
-                            .Cell("**重量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("JUR"), Decimal), AppGlobals.gKetaJUR_SYOSU_DISP, m_Joken.JurInjiDecZero)
+                            .Cell("**重量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("JUR"), Decimal), FK01.gKetaJUR_SYOSU_DISP, m_Joken.JurInjiDecZero)
                             .Cell("**重単位", 0, intTopRow).Value = CType(dr.Item("JUR_TANI_NM"), String)
                         End If
                     End If
@@ -1340,10 +1340,10 @@ Public Class FRM_DL02_001
             '受注No
             .Cell("**受注No").Value = CType(PI_dr("JYU_NO"), String).Trim
             '受注日
-            .Cell("**受注日").Value = CommonFormatter.ToYMDFormat(CType(PI_dr("DEN_YMD"), String), CommonFormatter.FORMAT_DATE_TYPE.JP_YMD)
+            .Cell("**受注日").Value = Com06.ToYMDFormat(CType(PI_dr("DEN_YMD"), String), Com06.FORMAT_DATE_TYPE.JP_YMD)
 
             '納期
-            .Cell("**納期").Value = CommonFormatter.ToYMDFormat(CType(PI_dr("NOUKI_YMD"), String), CommonFormatter.FORMAT_DATE_TYPE.JP_YMD)
+            .Cell("**納期").Value = Com06.ToYMDFormat(CType(PI_dr("NOUKI_YMD"), String), Com06.FORMAT_DATE_TYPE.JP_YMD)
 
             ''先方注文No
             .Cell("**先方注文No").Value = CType(PI_dr("TOKSK_TNO"), String)
@@ -1391,7 +1391,7 @@ Public Class FRM_DL02_001
             m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中　　" & m_nowDocNm})
             m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)
             With Me.XlsxReport1
-                .FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
                 '帳票出力処理スタート
                 .Report.Start(ReportMode.Immediate, m_nowDocNm)
                 .Report.File()
@@ -1416,7 +1416,7 @@ Public Class FRM_DL02_001
             End With
             If m_frmSyori IsNot Nothing Then
                 If m_sokuden = False Then
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+                    FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
                 End If
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
@@ -1479,7 +1479,7 @@ Public Class FRM_DL02_001
                         Dim dr As DataRow = drs(i)
 
                         ' A skipped line leaves both intMeisaiCnt and strSokoCd unchanged.
-                        If CInt(dr.Item("LINE_NO")) >= AppGlobals.gunyTAX_LAST_LINE_NO Then
+                        If CInt(dr.Item("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                             Continue For
                         End If
 
@@ -1514,7 +1514,7 @@ Public Class FRM_DL02_001
                         End If
 
                         '（品名２タイトル）
-                        .Cell("**品名２タイトル").Value = AppGlobals.gstrKIKAKU_TITLE
+                        .Cell("**品名２タイトル").Value = FK01.gstrKIKAKU_TITLE
 
                         '商品コード
                         .Cell("**商品コード", 0, intTopRow).Value = CType(dr.Item("HIN_CD"), String)
@@ -1540,11 +1540,11 @@ Public Class FRM_DL02_001
                             .Cell("**ロットNo", 0, intTopRow).Value = CType(dr.Item("LOT_NO"), String)
 
                             '賞味期限
-                            .Cell("**賞味期限", 0, intTopRow).Value = CommonFormatter.ToYMDFormat(CStr(dr.Item("SELL_BY_YMD")),
-                                                                            CommonFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .Cell("**賞味期限", 0, intTopRow).Value = Com06.ToYMDFormat(CStr(dr.Item("SELL_BY_YMD")),
+                                                                            Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                             '明細納期
-                            .Cell("**明細納期", 0, intTopRow).Value = CommonFormatter.ToYMDFormat(CStr(dr.Item("MEI_NOUKI_YMD")),
-                                                                            CommonFormatter.FORMAT_DATE_TYPE.SLASH_YMD)
+                            .Cell("**明細納期", 0, intTopRow).Value = Com06.ToYMDFormat(CStr(dr.Item("MEI_NOUKI_YMD")),
+                                                                            Com06.FORMAT_DATE_TYPE.SLASH_YMD)
 
                             '入数
                             If CType(dr.Item("IRI_SUR"), Decimal) <> 0 Then
@@ -1560,12 +1560,12 @@ Public Class FRM_DL02_001
 
                             '数量
                             If CType(dr.Item("SUR"), Decimal) <> 0 Then
-                                .Cell("**数量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("SUR"), Decimal), AppGlobals.gKetaSUR_SYOSU_DISP, m_Joken.SurInjiDecZero)
+                                .Cell("**数量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("SUR"), Decimal), FK01.gKetaSUR_SYOSU_DISP, m_Joken.SurInjiDecZero)
                                 .Cell("**単位", 0, intTopRow).Value = CType(dr.Item("TANI_NM"), String)
                             End If
 
                             If CType(dr.Item("JUR"), Decimal) <> 0 Then
-                                .Cell("**重量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("JUR"), Decimal), AppGlobals.gKetaJUR_SYOSU_DISP, m_Joken.JurInjiDecZero)
+                                .Cell("**重量", 0, intTopRow).Value = DecimalFormatString(CType(dr.Item("JUR"), Decimal), FK01.gKetaJUR_SYOSU_DISP, m_Joken.JurInjiDecZero)
                                 .Cell("**重単位", 0, intTopRow).Value = CType(dr.Item("JUR_TANI_NM"), String)
                             End If
                         End If
@@ -1700,10 +1700,10 @@ Public Class FRM_DL02_001
             '受注No
             .Cell("**受注No").Value = CType(PI_dr("JYU_NO"), String).Trim
             '受注日
-            .Cell("**受注日").Value = CommonFormatter.ToYMDFormat(CType(PI_dr("DEN_YMD"), String), CommonFormatter.FORMAT_DATE_TYPE.JP_YMD)
+            .Cell("**受注日").Value = Com06.ToYMDFormat(CType(PI_dr("DEN_YMD"), String), Com06.FORMAT_DATE_TYPE.JP_YMD)
 
             '納期
-            .Cell("**納期").Value = CommonFormatter.ToYMDFormat(CType(PI_dr("NOUKI_YMD"), String), CommonFormatter.FORMAT_DATE_TYPE.JP_YMD)
+            .Cell("**納期").Value = Com06.ToYMDFormat(CType(PI_dr("NOUKI_YMD"), String), Com06.FORMAT_DATE_TYPE.JP_YMD)
 
             ''先方注文No
             .Cell("**先方注文No").Value = CType(PI_dr("TOKSK_TNO"), String)
@@ -1753,7 +1753,7 @@ Public Class FRM_DL02_001
         ' fraction to test.
         If PI_syosuKeta = 0 Then
             '端数処理無しなら設定された書式で表示
-            strRtn = CommonFormatter.ToCurrency(strWork)
+            strRtn = Com06.ToCurrency(strWork)
         Else
             '小数部の値を取得
             Dim vntDecimalWork As String = strWork.Substring(strWork.Length - PI_syosuKeta, PI_syosuKeta)
@@ -1761,7 +1761,7 @@ Public Class FRM_DL02_001
             Select Case PI_zeroStyle
                 Case OrderSlipQueries.enmInjiDecimalZero.Zero
                     '常にゼロは小数点以下あり
-                    strRtn = CommonFormatter.ToCurrency(strWork)
+                    strRtn = Com06.ToCurrency(strWork)
                 Case OrderSlipQueries.enmInjiDecimalZero.Space
                     ' The fraction is the last PI_syosuKeta characters of strWork; "12.00" with 2
                     ' decimals gives "00".
@@ -1769,16 +1769,16 @@ Public Class FRM_DL02_001
                         ' Length - (PI_syosuKeta + 1) also drops the decimal point, so "12.00"
                         ' becomes "12". The PI_syosuKeta + 1 spaces keep the width of the removed
                         ' ".00", so values line up with those that keep a fraction.
-                        strRtn = CommonFormatter.ToCurrency(CommonFormatter.ToCurrency(strWork.Substring(0, strWork.Length - (PI_syosuKeta + 1)))) & Space(PI_syosuKeta + 1)
+                        strRtn = Com06.ToCurrency(Com06.ToCurrency(strWork.Substring(0, strWork.Length - (PI_syosuKeta + 1)))) & Space(PI_syosuKeta + 1)
                     Else
-                        strRtn = CommonFormatter.ToCurrency(strWork)
+                        strRtn = Com06.ToCurrency(strWork)
                     End If
                 ' Every style other than Zero and Space drops a zero fraction without padding.
                 Case Else
                     If CDec(vntDecimalWork) = 0 Then
-                        strRtn = CommonFormatter.ToCurrency(CommonFormatter.ToCurrency(strWork.Substring(0, strWork.Length - (PI_syosuKeta + 1))))
+                        strRtn = Com06.ToCurrency(Com06.ToCurrency(strWork.Substring(0, strWork.Length - (PI_syosuKeta + 1))))
                     Else
-                        strRtn = CommonFormatter.ToCurrency(strWork)
+                        strRtn = Com06.ToCurrency(strWork)
                     End If
             End Select
         End If
@@ -1804,7 +1804,7 @@ Public Class FRM_DL02_001
         Dim intRtn As Integer = -255
         Try
             strBuf = ""
-            Call Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", strBuf)
+            Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", strBuf)
             If strBuf = "0" Then
                 m_Joken.SokudenPreviewOn = False
             Else
@@ -1813,7 +1813,7 @@ Public Class FRM_DL02_001
 
             '印刷オンオフ
             For i As Integer = 0 To 1
-                Call Com05.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), strBuf)
+                Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), strBuf)
                 ' Any value other than "0", including a missing key, leaves the document checked.
                 If strBuf.Trim = "0" Then
                     m_chkInsatuOn(i).Checked = False
@@ -1849,18 +1849,18 @@ Public Class FRM_DL02_001
 
             If m_Joken.SokudenPreviewOn = True Then
 
-                Call Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "1")
             Else
-                Call Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SokudenPreviewOn", "0")
             End If
 
             Dim i As Integer
             For i = 0 To 1
 
                 If Me.m_chkInsatuOn(i).Checked = True Then
-                    Call Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
+                    Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
                 Else
-                    Call Com05.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
+                    Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")
                 End If
             Next
             intRtn = 0

@@ -53,9 +53,9 @@ Module MDL_DL02_Main
 
                 'ログ出力の為のPG_ID設定
                 gstrPgID = MDL_DL02_Main.C_PG_ID '条件画面に移行前に表示されるエラーメッセージタイトルの設定
-                If AppGlobals.FK01_Initialize(True, sErrMsg) <> 0 Then Exit Sub
+                If FK01.FK01_Initialize(True, sErrMsg) <> 0 Then Exit Sub
 
-                Call AppGlobals.FK01_WriteOpeLog("起動", "")
+                Call FK01.FK01_WriteOpeLog("起動", "")
 
                 'FormはusingをつけるとDisposeされるので注意
                 Using frm As New FRM_DL02_001
@@ -66,7 +66,7 @@ Module MDL_DL02_Main
                     End If
                 End Using
 
-                Call AppGlobals.FK01_Finalize()
+                Call FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception

@@ -534,7 +534,7 @@ Module OrderSlipQueries
     Public Function Update_DENHA_FL(ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As New StringBuilder
         Dim intRtn As Integer = -255
-        Dim emRetCode As CommonDefinitions.Com01Err
+        Dim emRetCode As Com01Def.Com01Err
         Dim bolBegan As Boolean = False
         Dim ds As DataSet
 
@@ -566,12 +566,12 @@ Module OrderSlipQueries
                 emRetCode = gcnnMain.ExecuteAdapter(strSQL.ToString, ds, "")
 
                 Select Case emRetCode
-                    Case CommonDefinitions.Com01Err.LockErr
+                    Case Com01Def.Com01Err.LockErr
                         PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません（受注データNo= " & strJDataNo & "）"
                         Exit Try
                     Case 0
                         '正常の場合は下のロジックを継続
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         PO_ErrMsg = "他の端末または他の処理により削除されています（受注データNo= " & strJDataNo & "）"
                         Exit Try
                     Case Else

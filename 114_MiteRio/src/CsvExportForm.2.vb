@@ -34,7 +34,7 @@ Partial Public Class CsvExportForm
             Me.m_targetData = PI_type
 
             '''' 出力ウィンドウサイズ設定の復元
-            If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", w_parm) = 0 And w_parm <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", w_parm) = 0 And w_parm <> "" Then
                 ' WindowState is stored as its numeric value (see FormClosing), and CStr of the
                 ' enum also yields the number, so the strings compare. When the stored state is
                 ' Minimized, neither state nor size is restored.
@@ -44,18 +44,18 @@ Partial Public Class CsvExportForm
                 Else
                     ' w_parm is reused for each key and overwritten by every read. A non-numeric
                     ' value makes CInt throw, which ends in Abort.
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", w_parm) = 0 And w_parm <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", w_parm) = 0 And w_parm <> "" Then
                         '前回サイズで復元
                         Me.Width = CInt(w_parm)
                     End If
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", w_parm) = 0 And w_parm <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", w_parm) = 0 And w_parm <> "" Then
                         '前回サイズで復元
                         Me.Height = CInt(w_parm)
                     End If
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", w_parm) = 0 And w_parm <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", w_parm) = 0 And w_parm <> "" Then
                         Me.Top = CInt(w_parm)
                     End If
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", w_parm) = 0 And w_parm <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", w_parm) = 0 And w_parm <> "" Then
                         Me.Left = CInt(w_parm)
                     End If
                 End If
@@ -93,7 +93,7 @@ Partial Public Class CsvExportForm
             End If
 
             'キーイベント
-            ControlHelper.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' SourceTable must be assigned by the caller before the form loads. If it is Nothing,
             ' the exception is caught and the dialog closes.
@@ -149,10 +149,10 @@ Partial Public Class CsvExportForm
 
             If Me.m_targetData = genmFK31_target.Seiqsyo Then
 
-                IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "formatText_Seiqsyo", W_selectFmt)
+                Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "formatText_Seiqsyo", W_selectFmt)
 
             Else
-                IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "formatText_Nouhin", W_selectFmt)
+                Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "formatText_Nouhin", W_selectFmt)
 
             End If
 
@@ -208,19 +208,19 @@ Partial Public Class CsvExportForm
     Private Sub CsvExportForm_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
 
         '''' 出力ウィンドウサイズ設定の保存
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         '選択種類を取っておく
         If Me.cboFormat.SelectedIndex >= 0 Then
             Select Case Me.m_targetData
                 Case genmFK31_target.Seiqsyo
-                    IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "formatText_Seiqsyo", Me.cboFormat.SelectedItem.Text)
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "formatText_Seiqsyo", Me.cboFormat.SelectedItem.Text)
                 Case Else
-                    IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "formatText_Nouhin", Me.cboFormat.SelectedItem.Text)
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "formatText_Nouhin", Me.cboFormat.SelectedItem.Text)
             End Select
         End If
 
@@ -388,7 +388,7 @@ Partial Public Class CsvExportForm
             End If
             ' Truncated before the duplicate checks, so they compare the name as it will be
             ' stored.
-            wkFmtNm = DateFormatter.Com06_StrCut(wkFmtNm, 36, "L", False)
+            wkFmtNm = Com06.Com06_StrCut(wkFmtNm, 36, "L", False)
 
             'チェック
             For ii As Integer = 0 To Me.cboFormat.Items.Count - 1

@@ -92,7 +92,7 @@ Partial Public Class CsvExportForm
                 End If
                 ' The limit is counted in bytes by DateFormatter.GetByteLength, so how many
                 ' characters fit depends on the text.
-                If DateFormatter.GetByteLength(koutei) > KOTEI_MOJI_LEN Then
+                If Com06.GetByteLength(koutei) > KOTEI_MOJI_LEN Then
                     PO_ErrMsg = "指定可能な固定文字は " & KOTEI_MOJI_LEN & " バイトまでです"
                     spd1_Sheet1.SetActiveCell(i, 2)
                     Exit Try

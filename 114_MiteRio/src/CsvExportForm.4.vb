@@ -106,7 +106,7 @@ Partial Public Class CsvExportForm
             Seiqsyo_AddOption("(売上明細)　品名", enmFld_Seq.UriBd_HinNm)
             ' This label includes the current value of AppGlobals.gstrKIKAKU_TITLE, read when the
             ' list is built.
-            Seiqsyo_AddOption("(売上明細)　" & AppGlobals.gstrKIKAKU_TITLE, enmFld_Seq.UriBd_Kikaku)
+            Seiqsyo_AddOption("(売上明細)　" & FK01.gstrKIKAKU_TITLE, enmFld_Seq.UriBd_Kikaku)
             Seiqsyo_AddOption("(売上明細)　税区分", enmFld_Seq.UriBd_KazeiRm)
             Seiqsyo_AddOption("(売上明細)　消費税率", enmFld_Seq.UriBd_Zeirit)
             Seiqsyo_AddOption("(売上明細)　税区分名＋税率", enmFld_Seq.UriBd_KazeiRm_Zeirit)

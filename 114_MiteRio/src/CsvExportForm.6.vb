@@ -325,10 +325,10 @@ Partial Public Class CsvExportForm
             Me.spd1_Sheet1.RowCount = 0
             Me.spd1_Sheet1.RowCount = wkFmt.itemList.Count
             Me.spd1_Sheet1.Columns(1).Locked = True									'複数の設定から選択肢がくらいにする
-            Me.spd1_Sheet1.Columns(1).BackColor = ControlHelper.lockedBackColor
+            Me.spd1_Sheet1.Columns(1).BackColor = CtlDef.lockedBackColor
 
             Me.spd1_Sheet1.Columns(2).Locked = True									'項目名設定[HBまたは固定]の列は基本ロック
-            Me.spd1_Sheet1.Columns(2).BackColor = ControlHelper.lockedBackColor
+            Me.spd1_Sheet1.Columns(2).BackColor = CtlDef.lockedBackColor
 
             For wkRow As Integer = 0 To wkFmt.itemList.Count - 1
                 Me.spd1_Sheet1.Cells(wkRow, 0).Text = wkFmt.itemList(wkRow).koumokuNm			'項目名
@@ -421,7 +421,7 @@ Partial Public Class CsvExportForm
                                 ' not kept on a field that no longer uses it.
                                 Me.spd1_Sheet1.Cells(e.Row, 2).Text = ""						'「固定文字」以外が選択されたら、項目名はクリア
                                 Me.spd1_Sheet1.Cells(e.Row, 2).Locked = True
-                                Me.spd1_Sheet1.Cells(e.Row, 2).BackColor = ControlHelper.lockedBackColor
+                                Me.spd1_Sheet1.Cells(e.Row, 2).BackColor = CtlDef.lockedBackColor
                             End If
                         End If
                     End Using

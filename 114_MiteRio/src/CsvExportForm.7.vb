@@ -255,7 +255,7 @@ Partial Public Class CsvExportForm
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
             End If
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(2, 0, 0)
 
             ' データ取得
@@ -282,7 +282,7 @@ Partial Public Class CsvExportForm
         Finally
             ' This runs on success and failure alike.
             If m_frmSyori IsNot Nothing Then
-                AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
             End If
@@ -386,7 +386,7 @@ Partial Public Class CsvExportForm
             sql.AppendLine(" UH.DEN_YMD ASC, UH.DATA_NO ASC, UB.LINE_NO ASC ")
 
             ' The table name must match the one read in Nouhin_KakouData.
-            If AppGlobals.gcnnMain.ExecuteAdapter(sql.ToString, PO_ds, "nouhinMei") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString, PO_ds, "nouhinMei") < 0 Then
                 PO_ErrMsg = "出力用データの読み込みに失敗しました（納品書）"
                 Exit Function
             End If

@@ -242,7 +242,7 @@ Partial Public Class CsvExportForm
 
 			' Closes a progress form left over from an earlier run before opening a new one.
 			If m_frmSyori IsNot Nothing Then m_frmSyori.Close() : m_frmSyori = Nothing
-			m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ出力中"})
+			m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ出力中"})
 			m_frmSyori.SetBarValue(2, 0, 0)
 
 			'ヘッダ・明細データ取得
@@ -271,7 +271,7 @@ Partial Public Class CsvExportForm
 				'FK01をアクティブに戻す
 				Dim wkErrMsg As String = ""
 				' Runs on success, failure and cancel, but only when the progress form exists.
-				AppGlobals.FK01_FncToTopGamen(Me.Handle, wkErrMsg)
+				FK01.FK01_FncToTopGamen(Me.Handle, wkErrMsg)
 
 				m_frmSyori.Close() : m_frmSyori = Nothing
 			End If
@@ -357,10 +357,10 @@ Partial Public Class CsvExportForm
 			SQL.AppendLine(" , SEQ_TAN.TAN_NM AS SEQ_EIG_TNT_NM ")
 			SQL.AppendLine("FROM ")
 			SQL.AppendLine(" M32_TOKSK AS SEQ ")
-			SQL.AppendLine(" LEFT JOIN M29_TANTO AS SEQ_TAN ON SEQ_TAN.TAN_CD = SEQ.EIG_TNT_CD AND SEQ_TAN.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "'  ")
+			SQL.AppendLine(" LEFT JOIN M29_TANTO AS SEQ_TAN ON SEQ_TAN.TAN_CD = SEQ.EIG_TNT_CD AND SEQ_TAN.KAISYA_CD = '" & FK01.gstrKaiCd & "'  ")
 			SQL.AppendLine("WHERE ")
 			SQL.AppendLine(" (SEQ.TOKSK_CD IN (" & strSeqCd & ")) AND  ")
-			SQL.AppendLine(" SEQ.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+			SQL.AppendLine(" SEQ.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 			SQL.AppendLine(") AS SEQ_1 ")
 			SQL.AppendLine("")
 
@@ -375,10 +375,10 @@ Partial Public Class CsvExportForm
 
 			SQL.AppendLine("FROM ")
 			SQL.AppendLine(" D11_URI_HD AS UH ")
-			SQL.AppendLine(" LEFT JOIN D12_URI_BD AS UB ON UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-			SQL.AppendLine(" LEFT JOIN M32_TOKSK AS TOK ON TOK.TOKSK_CD = UH.TOKSK_CD AND TOK.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-			SQL.AppendLine(" LEFT JOIN M29_TANTO AS UH_TAN ON UH_TAN.TAN_CD = UH.TAN_CD AND UH_TAN.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
-			SQL.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TAN ON TOK_TAN.TAN_CD = TOK.EIG_TNT_CD AND TOK_TAN.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+			SQL.AppendLine(" LEFT JOIN D12_URI_BD AS UB ON UB.DATA_NO = UH.DATA_NO AND UB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+			SQL.AppendLine(" LEFT JOIN M32_TOKSK AS TOK ON TOK.TOKSK_CD = UH.TOKSK_CD AND TOK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+			SQL.AppendLine(" LEFT JOIN M29_TANTO AS UH_TAN ON UH_TAN.TAN_CD = UH.TAN_CD AND UH_TAN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
+			SQL.AppendLine(" LEFT JOIN M29_TANTO AS TOK_TAN ON TOK_TAN.TAN_CD = TOK.EIG_TNT_CD AND TOK_TAN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 			SQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS UB_KAZ ON UB_KAZ.KAZEI = UB.KAZEI_CD ")
 			SQL.AppendLine("WHERE ")
 			' This condition on UB drops any slip header with no body lines, so the UB LEFT JOIN
@@ -387,9 +387,9 @@ Partial Public Class CsvExportForm
 			SQL.AppendLine(" UB.DENKU_CD <> 591 AND ")
 			' The closing date is converted here and converted back with Com06_99toDD when written
 			' to the rows.
-			SQL.AppendLine(" UH.SIME_YMD = '" & DateFormatter.Com06_DDto99(m_FK31_SimeYmd) & "' AND ")
+			SQL.AppendLine(" UH.SIME_YMD = '" & Com06.Com06_DDto99(m_FK31_SimeYmd) & "' AND ")
 			SQL.AppendLine(" (UH.SEQSK_CD IN (" & strSeqCd & ")) AND  ")
-			SQL.AppendLine(" UH.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+			SQL.AppendLine(" UH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 			SQL.AppendLine(") AS URI ON ")
 			SQL.AppendLine(" URI.SEQSK_CD = SEQ_1.SEQ_TOKSK_CD ")
 			SQL.AppendLine(" ORDER BY ")
@@ -398,7 +398,7 @@ Partial Public Class CsvExportForm
 			' adjacent.
 			SQL.AppendLine(" SEQ_1.SEQ_TOKSK_CD ASC, URI.DEN_YMD ASC, URI.DATA_NO ASC, URI.LINE_NO ASC ")
 
-			If AppGlobals.gcnnMain.ExecuteAdapter(SQL.ToString, PO_ds, "seiqUriMei") < 0 Then
+			If FK01.gcnnMain.ExecuteAdapter(SQL.ToString, PO_ds, "seiqUriMei") < 0 Then
 
 				PO_ErrMsg = "出力用データの読み込みに失敗しました（請求書）"
 				Exit Try
@@ -517,7 +517,7 @@ Partial Public Class CsvExportForm
 
 				'設定
 				drNouhinMei(enmFld_Seq.Renban_Seq.ToString) = renbanSeq
-				drNouhinMei("SIME_YMD") = DateFormatter.Com06_99toDD(m_FK31_SimeYmd)
+				drNouhinMei("SIME_YMD") = Com06.Com06_99toDD(m_FK31_SimeYmd)
 				drNouhinMei("KAISYU_YMD") = strKaisyuYmd
 				' These come from the selected customer row and repeat on every row of that
 				' customer; a DBNull there makes CDec throw.

@@ -462,7 +462,7 @@ Partial Public Class CsvExportForm
                                                 Case "DEN_YMD", "HAIT_YMD"
                                                     wkStr1 = wkStr1.Substring(0, 4) & "/" & wkStr1.Substring(4, 2) & "/" & wkStr1.Substring(6, 2)
                                                 Case "SIME_YMD"
-                                                    wkStr1 = DateFormatter.Com06_99toDD(wkStr1)
+                                                    wkStr1 = Com06.Com06_99toDD(wkStr1)
                                                     wkStr1 = wkStr1.Substring(0, 4) & "/" & wkStr1.Substring(4, 2) & "/" & wkStr1.Substring(6, 2)
                                             End Select
                                         End If
@@ -565,12 +565,12 @@ Partial Public Class CsvExportForm
             ' company.
             sql.AppendLine(" M23.LINE_NO = 1 ")
             ' Doubling quotes keeps a company code containing ' inside the SQL literal.
-            sql.AppendLine(" AND M23.KAISYA_CD = '" & AppGlobals.gstrKaiCd.Replace("'", "''") & "' ")
+            sql.AppendLine(" AND M23.KAISYA_CD = '" & FK01.gstrKaiCd.Replace("'", "''") & "' ")
             sql.AppendLine(" ORDER BY ")
             sql.AppendLine(" M23.KAISYU_CD ASC ")
 
             Dim ds As New DataSet
-            If AppGlobals.gcnnMain.ExecuteAdapter(sql.ToString, ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sql.ToString, ds, "") < 0 Then
                 PO_ErrMsg = "回収・支払方法マスタの読み込みに失敗しました"
                 Exit Try
             End If
@@ -617,7 +617,7 @@ Partial Public Class CsvExportForm
         End If
 
         '締日を日付に変換
-        dd = DateFormatter.Com06_ToDate(DateFormatter.Com06_99toDD(PI_SimeYmd), False)
+        dd = Com06.Com06_ToDate(Com06.Com06_99toDD(PI_SimeYmd), False)
         ' 支払（回収）日取得し、YYYYMMで取得
         dd = dd.AddMonths(CInt(dtRows(0).Item("KAISYU_MON_1")))
 
@@ -634,7 +634,7 @@ Partial Public Class CsvExportForm
             wYmd = dd.ToString("yyyyMM", DateTimeFormatInfo.InvariantInfo) & _
             CInt(dtRows(0).Item("KAISYU_DAY_1")).ToString("00")
         End If
-        CalcKaisyuYmd = DateFormatter.Com06_99toDD(wYmd)
+        CalcKaisyuYmd = Com06.Com06_99toDD(wYmd)
 
     End Function
 

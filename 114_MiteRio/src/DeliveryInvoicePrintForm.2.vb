@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class DeliveryInvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     Private m_sokuden As Boolean = False
 
@@ -21,7 +21,7 @@ Partial Public Class DeliveryInvoicePrintForm
     Private m_WRUploadTorihikiskCd As String = ""
     Private m_WRUploadTorihikiskNm1 As String = ""
     Private m_WRUploadTorihikiskNm2 As String = ""
-    Private totalByZeirit As New List(Of AppDefs.gtypTotalByZeirit)
+    Private totalByZeirit As New List(Of FKDef.gtypTotalByZeirit)
 
 
     '**************************************************
@@ -41,7 +41,7 @@ Partial Public Class DeliveryInvoicePrintForm
             pnl1.Dock = DockStyle.Fill
 
             'フォームの大きさを元に戻す
-            If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strIni) = 0 And strIni <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strIni) = 0 And strIni <> "" Then
                 ' The state is stored as the enum's number, so it is compared against CStr of the
                 ' enum value. A saved Minimized state restores neither the minimized state nor the
                 ' saved bounds, so the window opens at its designer size.
@@ -51,16 +51,16 @@ Partial Public Class DeliveryInvoicePrintForm
                 Else
                     ' Size and position are restored only for a normal window. A non-numeric value
                     ' makes CInt throw, which aborts the form through the Catch block.
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIni) = 0 And strIni <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strIni) = 0 And strIni <> "" Then
                         Me.Width = CInt(strIni)
                     End If
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIni) = 0 And strIni <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strIni) = 0 And strIni <> "" Then
                         Me.Height = CInt(strIni)
                     End If
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIni) = 0 And strIni <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strIni) = 0 And strIni <> "" Then
                         Me.Top = CInt(strIni)
                     End If
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIni) = 0 And strIni <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strIni) = 0 And strIni <> "" Then
                         Me.Left = CInt(strIni)
                     End If
                 End If
@@ -68,14 +68,14 @@ Partial Public Class DeliveryInvoicePrintForm
 
             'プレビュー
             chkPreview.Checked = True
-            IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", strIni)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strIni)
             ' Only an explicit "0" turns preview off. Any other value leaves it on.
             If strIni = "0" Then
                 chkPreview.Checked = False
             End If
 
             'テンプレートファイル名
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppGlobals.gstrPgID & "_" & AppGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             '印刷対象チェックボックス（コントロール配列）
             m_chkInsatuOn(0) = chkInsatuOn_Nouhin
@@ -115,13 +115,13 @@ Partial Public Class DeliveryInvoicePrintForm
             txtTokskCd.m_GaikokuLockOn = 2
 
             'コンボボックス設定（(対象データなしでも)「全て」を表示する）
-            ComboBoxHelper.FK04_SetCombo_Jigyou(True, strMsg, BusinessCombo)                   '事業
+            FK04.FK04_SetCombo_Jigyou(True, strMsg, BusinessCombo)                   '事業
             ' This must follow FK04_SetCombo_Jigyou, because the selection is looked up in the
             ' list that call fills.
-            ComboBoxHelper.FK04_GetComboSelectIndex(BusinessCombo, MDL_DL11_Main.m_Joken.JigyouCd, True, -1, 0)
+            FK04.FK04_GetComboSelectIndex(BusinessCombo, MDL_DL11_Main.m_Joken.JigyouCd, True, -1, 0)
 
             'Webレポート対応（アップロードボタンは使用時のみ表示）
-            If AppGlobals.gunyWEB_REPORT_OPTION = AppDefs.genmWebReportOption.Ari Then
+            If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                 chkWRRenkei.Visible = True
                 chkWRRenkei.Enabled = True
                 chkWRRenkei.Checked = False

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class DeliveryInvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "フォームイベント"
 
@@ -19,7 +19,7 @@ Partial Public Class DeliveryInvoicePrintForm
             '-----------------------------------------------
             ' アクティブフォームの設定
             '-----------------------------------------------
-            nRet = AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strErrMsg)
+            nRet = FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg)
             ' Exit Sub runs the Finally block, so any message set by FK01_UpdateActivePG is shown
             ' and InitErr is set.
             If nRet < 0 Then
@@ -29,17 +29,17 @@ Partial Public Class DeliveryInvoicePrintForm
             '-----------------------------------------------
             ' ショートカットキーの設定
             '-----------------------------------------------
-            Call ControlHelper.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '-----------------------------------------------------------------------
             ' 売上即伝の場合
             ' airOrderから呼び出し対応 ここから
             '-----------------------------------------------------------------------
-            If AppGlobals.gstrAddParam.Length > 3 AndAlso AppGlobals.gstrAddParam(2) = "売上即伝" Then
+            If FK01.gstrAddParam.Length > 3 AndAlso FK01.gstrAddParam(2) = "売上即伝" Then
 
                 ' Exit Sub still runs the Finally block. It shows this message and switches to
                 ' InitErr, and the form is not closed.
-                If AppGlobals.gstrAddParam(3).Trim = "" Then
+                If FK01.gstrAddParam(3).Trim = "" Then
                     strErrMsg = "即伝発行する売上データNoが指定されていません"
                     Exit Sub
                 End If
@@ -50,7 +50,7 @@ Partial Public Class DeliveryInvoicePrintForm
                 Me.Visible = False
                 Dim prevCkPreview As Boolean
 
-                m_Joken.DataNo = AppGlobals.gstrAddParam(3)
+                m_Joken.DataNo = FK01.gstrAddParam(3)
                 rdoHakkoAll.Checked = True
                 radKeijoAll.Checked = True
 
@@ -67,7 +67,7 @@ Partial Public Class DeliveryInvoicePrintForm
                 'WebReport納品書：データ作成後に売上即伝の処理を行う。
 
                 'FK拡張 電子帳簿保存納品書:
-                If AppGlobals.gunyWEB_REPORT_OPTION = AppDefs.genmWebReportOption.Ari Then
+                If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                     ' On a failed connection only the upload is skipped. m_PriSkipFl keeps its
                     ' value, so printing still runs when it is 0.
                     If MDL_FK30_WebReport.ConnectToWebReportDB(strErrMsg) <> 0 Then
@@ -150,21 +150,21 @@ Partial Public Class DeliveryInvoicePrintForm
         '-----------------------------------------------
         ' 操作ログ出力
         '-----------------------------------------------
-        Call AppGlobals.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         '-----------------------------------------------
         ' フォーム位置・スタイル保持
         '-----------------------------------------------
-        Call IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
-        Call IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
         If chkPreview.Checked = True Then
-            Call IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         ' 条件をiniFile へ保存
@@ -178,7 +178,7 @@ Partial Public Class DeliveryInvoicePrintForm
     Private Sub FRM_DL11_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         ' コンボボックス判定
-        If ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
 
         ' A disabled form ignores F1, so a second search cannot start while btnSearch_Click runs
         ' with the form disabled.
@@ -377,7 +377,7 @@ Partial Public Class DeliveryInvoicePrintForm
             End If
 
             ' 操作ログ出力
-            Call AppGlobals.FK01_WriteOpeLog("検索", _
+            Call FK01.FK01_WriteOpeLog("検索", _
                         "発行区分" & strTmp & ", " _
                         & "更新日: " & ChangeDateFromBox.Text & " ～ " & ChangeDateToBox.Text & ", " _
                         & "得意先コード: " & txtTokskCd.Text _
@@ -398,7 +398,7 @@ Partial Public Class DeliveryInvoicePrintForm
             '-----------------------------------------------
             ' 処理状況画面が未表示の場合
             If m_frmSyori Is Nothing Then
-                m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
 
@@ -411,7 +411,7 @@ Partial Public Class DeliveryInvoicePrintForm
 
             'WebReport納品書:指定のユーザーのデータのみに絞る
             'FK拡張 電子帳簿保存納品書:
-            If AppGlobals.gunyWEB_REPORT_OPTION = AppDefs.genmWebReportOption.Ari AndAlso chkWRRenkei.Checked Then
+            If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari AndAlso chkWRRenkei.Checked Then
                 ' A copy is taken before Clear because the kept rows are imported back one by one.
                 ' Clear keeps the columns, so ImportRow still fits.
                 dtWork = m_dtDenpyo.Copy
@@ -493,7 +493,7 @@ Partial Public Class DeliveryInvoicePrintForm
             If Not m_frmSyori Is Nothing Then
                 ' In single-slip mode the form is hidden, so it is not brought to the front.
                 If m_sokuden = False Then
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle, strErrMsg)
+                    Call FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg)
                 End If
                 m_frmSyori.Close()
                 m_frmSyori = Nothing
@@ -533,7 +533,7 @@ Partial Public Class DeliveryInvoicePrintForm
                 ' failure here from hiding the message below.
                 If Not m_frmSyori Is Nothing Then
                     If m_sokuden = False Then
-                        Call AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                        Call FK01.FK01_FncToTopGamen(Me.Handle, "")
                     End If
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
@@ -778,7 +778,7 @@ Partial Public Class DeliveryInvoicePrintForm
 
                     dr = m_dtDenpyo.Rows(i)
                     ' 売上日
-                    .Cells(i, 0).Text = DateFormatter.Com06_DayFmt(dr.Item("DEN_YMD").ToString())
+                    .Cells(i, 0).Text = Com06.Com06_DayFmt(dr.Item("DEN_YMD").ToString())
 
                     ' 伝票No
                     .Cells(i, 1).Text = dr.Item("DEN_NO").ToString

@@ -1,5 +1,5 @@
 Partial Public Class DeliveryInvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "メンバー定数"
 
@@ -71,7 +71,7 @@ Partial Public Class DeliveryInvoicePrintForm
                     Call SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
                     Call SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
                     ' Upload is offered only when the WebReport option is enabled.
-                    If AppGlobals.gunyWEB_REPORT_OPTION = AppDefs.genmWebReportOption.Ari Then
+                    If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                         Call SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.CanUse)
                     Else
                         Call SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
@@ -164,15 +164,15 @@ Partial Public Class DeliveryInvoicePrintForm
             '-------------------------------------------------
             ' デザインファイルの存在チェック
 
-            If IniFileWriter.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, _
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, _
                                            False) <> 0 Then
                 strErrMsg = "デザインファイルがありません" & vbCrLf & _
-                            "(" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                            "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
             ' ＣＳＶｱｯﾌﾟﾛｰﾄﾞ用ディレクトリが無ければ作成する。v1.04
-            Dim strUploadTempDir As String = AppGlobals.gstrMyTmpDirNm & "\" & "WRUploadTemp"
+            Dim strUploadTempDir As String = FK01.gstrMyTmpDirNm & "\" & "WRUploadTemp"
             ' The folder is emptied each time, so only files written by this upload remain in it.
             If System.IO.Directory.Exists(strUploadTempDir) Then
                 For Each wkFileNm As String In System.IO.Directory.GetFiles(strUploadTempDir)
@@ -199,7 +199,7 @@ Partial Public Class DeliveryInvoicePrintForm
             If SalesPrintData.GetData_Meisai(_dataSet, strErrMsg) < 0 Then Exit Try
             ' If m_dtMeisai has no rows, Rows(0) throws and the message comes from the Catch
             ' below.
-            AppGlobals.FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の売上No: " & _
+            FK01.FK01_WriteOpeLog("ｱｯﾌﾟﾛｰﾄﾞ", "1行目の売上No: " & _
                 CStr(MDL_DL11_Main.m_dtMeisai.Rows(0)("DEN_NO")).Trim() & _
                 ", 指定伝票件数: " & MDL_DL11_Main.m_dtPrintOn.Rows.Count)
 
@@ -246,7 +246,7 @@ Partial Public Class DeliveryInvoicePrintForm
             Try
                 If MDL_DL11_Main.m_frmSyori IsNot Nothing Then
                     If Not m_sokuden Then
-                        AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                        FK01.FK01_FncToTopGamen(Me.Handle, "")
                     End If
 
                     MDL_DL11_Main.m_frmSyori.Close()
@@ -315,7 +315,7 @@ Partial Public Class DeliveryInvoicePrintForm
             Try
                 If MDL_DL11_Main.m_frmSyori IsNot Nothing Then
                     If Not m_sokuden Then
-                        AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                        FK01.FK01_FncToTopGamen(Me.Handle, "")
                     End If
 
                     MDL_DL11_Main.m_frmSyori.Close()
@@ -370,10 +370,10 @@ Partial Public Class DeliveryInvoicePrintForm
             '-------------------------------------------------
             ' デザインファイルの存在チェック
 
-            If IniFileWriter.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, _
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, _
                                            False) <> 0 Then
                 strErrMsg = "デザインファイルがありません" & vbCrLf & _
-                            "(" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                            "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
             End If
 
@@ -397,7 +397,7 @@ Partial Public Class DeliveryInvoicePrintForm
             '-------------------------------------------------
             ' 印刷データの取得
             If SalesPrintData.GetData_Meisai(_dataSet, strErrMsg) < 0 Then Exit Try
-            AppGlobals.FK01_WriteOpeLog("発行", "1行目の売上No: " & _
+            FK01.FK01_WriteOpeLog("発行", "1行目の売上No: " & _
                                   CInt(MDL_DL11_Main.m_dtMeisai.Rows(0)("DEN_NO")) & _
                                   ", 指定伝票件数: " & MDL_DL11_Main.m_dtPrintOn.Rows.Count)
 
@@ -410,7 +410,7 @@ Partial Public Class DeliveryInvoicePrintForm
                     m_nowDocNm = m_docNm(i)     ' WEB用帳票名
 
                     'v1.04 印刷対象ならプリンタ設定
-                    AppGlobals.FK01_SetDefaultPrinter(arrPrintNM(i))
+                    FK01.FK01_SetDefaultPrinter(arrPrintNM(i))
 
                     '-------------------------------------------------
                     ' データ印刷（レポート生成）
@@ -419,7 +419,7 @@ Partial Public Class DeliveryInvoicePrintForm
                         Exit Try
                     End If
 
-                    Dim frmPreview As New FRM_COM01_Preview(m_nowDocNm, AppGlobals.gstrMyTmpDirNm & "\" & m_nowDocNm, arrPrintNM(i))
+                    Dim frmPreview As New FRM_COM01_Preview(m_nowDocNm, FK01.gstrMyTmpDirNm & "\" & m_nowDocNm, arrPrintNM(i))
                     ' GetDocument looks up the report by the name PrintData started it with.
                     ' m_nowDocNm must therefore not change between PrintData and this call.
                     frmPreview.SetDocument(Me.XlsxReport1.GetDocument(m_nowDocNm))
@@ -450,12 +450,12 @@ Partial Public Class DeliveryInvoicePrintForm
                                 objStackFrame.GetMethod().Name
         Finally
             'v1.04
-            AppGlobals.FK01_SetDefaultPrinter(AppGlobals.gstrDefaultPrinterNm)  'プリンタの設定、初期化
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)  'プリンタの設定、初期化
 
             Try
                 If MDL_DL11_Main.m_frmSyori IsNot Nothing Then
                     If Not m_sokuden Then
-                        AppGlobals.FK01_FncToTopGamen(Me.Handle, "")
+                        FK01.FK01_FncToTopGamen(Me.Handle, "")
                     End If
 
                     MDL_DL11_Main.m_frmSyori.Close()
@@ -514,7 +514,7 @@ Partial Public Class DeliveryInvoicePrintForm
                     Dim bolDefPrinter As Boolean = False
 
                     'cChkInsatu(0-3)様の名称でiniファイルから各プリンタ登録済み名を取得
-                    IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, MDL_DL11_Main.m_iniKeyPrinterNm(i), tmpPrinterNm)
+                    Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, MDL_DL11_Main.m_iniKeyPrinterNm(i), tmpPrinterNm)
                     Dim strFncRet As String = ""
                     ' A non-empty return from Com02_CheckWanPrinter is used as the printer name
                     ' itself. Only an empty return falls back to the name found in strPrinterNm.
@@ -566,7 +566,7 @@ Partial Public Class DeliveryInvoicePrintForm
 
             '-------------------------------------------------
             'ver1.04
-            MDL_DL11_Main.m_frmSyori = New ProgressForm(Me, True, {"データ出力中　　" & m_nowDocNm})
+            MDL_DL11_Main.m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中　　" & m_nowDocNm})
 
             ' プログレスＢＡＲ設定
             MDL_DL11_Main.m_frmSyori.SetBarValue(MDL_DL11_Main.m_dtPrintOn.Rows.Count, 0, 0)
@@ -575,7 +575,7 @@ Partial Public Class DeliveryInvoicePrintForm
                 MDL_DL11_Main.m_frmSyori.SetBarValue(MDL_DL11_Main.m_dtPrintOn.Rows.Count, 0, 0)
                 With Me.XlsxReport1
                     'テンプレートの設定
-                    .FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                    .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                     ' ファイルの出力
 
@@ -623,7 +623,7 @@ Partial Public Class DeliveryInvoicePrintForm
                 MDL_DL11_Main.m_frmSyori.SetBarValue(1, 0, 0)
                 With Me.XlsxReport1
                     'テンプレートの設定
-                    .FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                    .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
                     .Report.Start(AdvanceSoftware.VBReport.ReportMode.Report, m_nowDocNm)
                     .Report.File()
 
@@ -650,7 +650,7 @@ Partial Public Class DeliveryInvoicePrintForm
             ' the caller's Finally to close.
             If MDL_DL11_Main.m_frmSyori IsNot Nothing Then
                 If Not m_sokuden Then
-                    AppGlobals.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+                    FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
                 End If
 
                 MDL_DL11_Main.m_frmSyori.Close()

@@ -14,7 +14,7 @@ Imports System.Convert
 
 
 Partial Public Class DeliveryInvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'レポート種類
     '  納品書
@@ -71,7 +71,7 @@ Partial Public Class DeliveryInvoicePrintForm
                         ' 24 items per page, item 25 opens page 2 and item 49 opens page 3. With
                         ' the three-part form's 5, item 6 opens page 2. Lines at or above
                         ' gunyTAX_LAST_LINE_NO never start a page.
-                        If WR_LineCnt = (m_meisaiCnt * WR_PageCnt + 1) AndAlso CInt(WR_Row.Item("LINE_NO")) < AppGlobals.gunyTAX_LAST_LINE_NO Then
+                        If WR_LineCnt = (m_meisaiCnt * WR_PageCnt + 1) AndAlso CInt(WR_Row.Item("LINE_NO")) < FK01.gunyTAX_LAST_LINE_NO Then
                             '新しいページを作成する
                             WR_PageCnt += 1
                             Call MakeNewPage(WR_PageCnt, WR_RotArray(i))
@@ -82,7 +82,7 @@ Partial Public Class DeliveryInvoicePrintForm
                             WR_Ret += 2
                         End If
                     End If
-                    If CInt(WR_Row.Item("LINE_NO")) >= AppGlobals.gunyTAX_LAST_LINE_NO Then
+                    If CInt(WR_Row.Item("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                         ' Lines at or above gunyTAX_LAST_LINE_NO are not printed. Undoing the
                         ' count and the two-row advance keeps the next printed item in the same
                         ' slot, but their amounts still go into the totals below.
@@ -134,7 +134,7 @@ Partial Public Class DeliveryInvoicePrintForm
                                 ' A zero weight, quantity, unit price or amount leaves its cell
                                 ' blank rather than printing 0.
                                 .Cell("**重量", 0, WR_Ret).Value = DecimalFormatString(CDec(WR_Row.Item("JUR")), _
-                                                                                     AppGlobals.gKetaJUR_SYOSU_DISP, _
+                                                                                     FK01.gKetaJUR_SYOSU_DISP, _
                                                                                      m_Joken.JurInjiDecZero)
                             End If
                             If CDec(WR_Row.Item("SUR")) <> 0 Then
@@ -144,7 +144,7 @@ Partial Public Class DeliveryInvoicePrintForm
                                 ' SUR 24 prints 2 beside (24<TANI_NM>).
                                 If CStr(WR_Row.Item("TANKA_FL")) = "P" Or CStr(WR_Row.Item("TANKA_FL")) = "K" Then
                                     .Cell("**数量", 0, WR_Ret).Value = DecimalFormatString(CDec(WR_Row.Item("SUR")), _
-                                                                                         AppGlobals.gKetaSUR_SYOSU_DISP, _
+                                                                                         FK01.gKetaSUR_SYOSU_DISP, _
                                                                                          m_Joken.SurInjiDecZero)
                                     .Cell("**数量内訳", 0, WR_Ret).Value = ""
                                 Else
@@ -153,7 +153,7 @@ Partial Public Class DeliveryInvoicePrintForm
                                                                                          SalesPrintData.enmInjiDecimalZero.Nasi)
 
                                     .Cell("**数量内訳", 0, WR_Ret).Value = "(" & DecimalFormatString(CDec(WR_Row.Item("SUR")), _
-                                                                                                     AppGlobals.gKetaSUR_SYOSU_DISP, _
+                                                                                                     FK01.gKetaSUR_SYOSU_DISP, _
                                                                                                      m_Joken.SurInjiDecZero) & CStr(WR_Row.Item("TANI_NM")) & ")"
                                 End If
                             End If
@@ -215,7 +215,7 @@ Partial Public Class DeliveryInvoicePrintForm
                                 End If
                                 If CDec(WR_Row.Item("TANKA")) <> 0 Then
                                     .Cell("**単価", 0, WR_Ret).Value = DecimalFormatString(CDec(WR_Row.Item("TANKA")), _
-                                                                                         AppGlobals.gKetaTANKA_SYOSU_DISP, _
+                                                                                         FK01.gKetaTANKA_SYOSU_DISP, _
                                                                                          m_Joken.TankaInjiDecZero)
                                 End If
                                 If CDec(WR_Row.Item("KIN")) <> 0 Then
@@ -370,7 +370,7 @@ Partial Public Class DeliveryInvoicePrintForm
             End If
 
             If m_Joken.printDenYmd Then
-                .Cell("**売上日", 0, 0).Value = DateFormatter.ToYMDFormat(CStr(PI_dr.Item("DEN_YMD")), DateFormatter.FORMAT_DATE_TYPE.JP_YMD)
+                .Cell("**売上日", 0, 0).Value = Com06.ToYMDFormat(CStr(PI_dr.Item("DEN_YMD")), Com06.FORMAT_DATE_TYPE.JP_YMD)
             End If
 
             '得意先名１が無ければ納品先名１を置き換える
@@ -454,27 +454,27 @@ Partial Public Class DeliveryInvoicePrintForm
 
         ' With no decimals there is no fraction to test, so the zero style has no effect.
         If PI_syosuKeta = 0 Then     '小数点以下の桁数が0なら小数点セットしない
-            WR_strFormat = DateFormatter.ToCurrency(wk)
+            WR_strFormat = Com06.ToCurrency(wk)
         Else
             ' The last PI_syosuKeta characters are the decimals, e.g. 12.50 with 2 gives "50" and
             ' 12.00 gives "00".
             Dim sikisu As String = wk.Substring(wk.Length - PI_syosuKeta, PI_syosuKeta)
             Select Case PI_zeroStyle
                 Case SalesPrintData.enmInjiDecimalZero.Zero
-                    WR_strFormat = DateFormatter.ToCurrency(wk)
+                    WR_strFormat = Com06.ToCurrency(wk)
                 Case SalesPrintData.enmInjiDecimalZero.Space
                     If CDec(sikisu) = 0 Then
                         ' 12.00 with 2 decimals becomes 12 followed by three spaces, the width of
                         ' ".00".
-                        WR_strFormat = DateFormatter.ToCurrency(DateFormatter.ToCurrency(wk.Substring(0, wk.Length - (PI_syosuKeta + 1)))) & New String(" "c, PI_syosuKeta + 1)
+                        WR_strFormat = Com06.ToCurrency(Com06.ToCurrency(wk.Substring(0, wk.Length - (PI_syosuKeta + 1)))) & New String(" "c, PI_syosuKeta + 1)
                     Else
-                        WR_strFormat = DateFormatter.ToCurrency(wk)
+                        WR_strFormat = Com06.ToCurrency(wk)
                     End If
                 Case Else
                     If CDec(sikisu) = 0 Then
-                        WR_strFormat = DateFormatter.ToCurrency(DateFormatter.ToCurrency(wk.Substring(0, wk.Length - (PI_syosuKeta + 1))))
+                        WR_strFormat = Com06.ToCurrency(Com06.ToCurrency(wk.Substring(0, wk.Length - (PI_syosuKeta + 1))))
                     Else
-                        WR_strFormat = DateFormatter.ToCurrency(wk)
+                        WR_strFormat = Com06.ToCurrency(wk)
                     End If
             End Select
         End If

@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Class DeliveryInvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     '''<summary>
     '''Required method for Designer support - do not modify

@@ -5,7 +5,7 @@ Imports AppDefs
 
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class DeliveryInvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -8,7 +8,7 @@ Imports MiteRio.FK99
 Imports System.Globalization
 
 Partial Public Class DeliveryInvoicePrintForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'WebReport
 
@@ -481,7 +481,7 @@ Partial Public Class DeliveryInvoicePrintForm
                 m_nowDocNm = m_docNm(i)
                 m_PgTableInfo.PG_NM = m_nowDocNm
 
-                m_frmSyori = New ProgressForm(Me, True, "アップロード中　　" & m_nowDocNm)
+                m_frmSyori = New FRM_COM09_001(Me, True, "アップロード中　　" & m_nowDocNm)
                 ' Bar maximum is the row count of m_dtPrintOn; it advances once per row of
                 ' WR_DrSeg.
                 m_frmSyori.SetBarValue(m_dtPrintOn.Rows.Count, 0, 0)

@@ -29,7 +29,7 @@ Public Class DetailForm
         Try
 
             '短縮キー取得
-            ControlHelper.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
 
             'プリンタ一コンボボックスセット
             m_cboPrinter(0) = Me.cboPrinter_Nouhin
@@ -80,7 +80,7 @@ Public Class DetailForm
         ' KeyPreview is on, so the form sees keys before the focused control. Keys are skipped
         ' while a dropdown is open, so F5 and Esc act on the dropdown, and also while the form is
         ' disabled.
-        If ControlHelper.GetCustomControlIsDroppedDown(Me.ActiveControl) = True OrElse Me.Enabled = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True OrElse Me.Enabled = False Then
             Exit Sub
         End If
 
@@ -125,11 +125,11 @@ Public Class DetailForm
             ' m_Joken has already been updated by SetJoken at this point. If a combo's
             ' SelectedItem is Nothing, the exception is shown in Finally and the dialog stays
             ' open.
-            IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter_Nouhin.SelectedItem.Text)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter_Nouhin.SelectedItem.Text)
 
             'それぞれのプリンタ名を書き込み
             For i As Integer = 0 To 3
-                IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL11_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL11_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
             Next
 
             ' This runs after SetJoken, so the shared file gets the values just taken from the
@@ -231,7 +231,7 @@ Public Class DetailForm
                 Dim defaultPrinter As String = ""
 
                 'プリンタ名を取得
-                If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL11_Main.m_iniKeyPrinterNm(i), strRet) = 0 And strRet <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL11_Main.m_iniKeyPrinterNm(i), strRet) = 0 And strRet <> "" Then
                     selPrinterIni = Trim(strRet)
                 End If
 
@@ -241,7 +241,7 @@ Public Class DetailForm
                 'wanファイルに書かれているかチェック
                 selPrinter = Com02.Com02_CheckWanPrinter(selPrinterIni, "", False)
 
-                printerList = ComboBoxHelper.FK04_GetPrinter(defaultPrinter)
+                printerList = FK04.FK04_GetPrinter(defaultPrinter)
                 For index As Integer = 0 To printerList.Length - 1
                     cboControl.AddList(printerList(index), printerList(index))
                 Next
@@ -250,9 +250,9 @@ Public Class DetailForm
                 ' defaultPrinter as it stands after FK04_GetPrinter, then the first entry. With an
                 ' empty printer list the combo keeps no selection.
                 If selPrinter <> "" Then
-                    ComboBoxHelper.FK04_GetComboSelectIndex(CObj(cboControl), selPrinter, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(CObj(cboControl), selPrinter, True, 0, 1)
                 Else
-                    ComboBoxHelper.FK04_GetComboSelectIndex(CObj(cboControl), defaultPrinter, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(CObj(cboControl), defaultPrinter, True, 0, 1)
 
                     If cboControl.SelectedIndex = -1 And cboControl.Items.Count > 0 Then
                         cboControl.SelectedIndex = 0
@@ -325,7 +325,7 @@ Public Class DetailForm
                 ' assignment to chkInjiKubunKisai raises its CheckedChanged when the value
                 ' changes. chkPrintKin's check state is loaded again further down, but its Enabled
                 ' state stays as that handler set it.
-                Me.chkInjiHinNm2.Text = AppGlobals.gstrKIKAKU_TITLE
+                Me.chkInjiHinNm2.Text = FK01.gstrKIKAKU_TITLE
 
                 '区分記載請求書等保存方式で印刷する
                 Me.chkInjiKubunKisai.Checked = .injiKubunKisai
@@ -423,7 +423,7 @@ Public Class DetailForm
                 Me.chkSokudenPreviewOn.Checked = .SokudenPreviewOn
 
                 'WebReport対象
-                If AppGlobals.gunyWEB_REPORT_OPTION = AppDefs.genmWebReportOption.Ari Then
+                If FK01.gunyWEB_REPORT_OPTION = FKDef.genmWebReportOption.Ari Then
                     ' Both WebReport rows are hidden without the option, but SetJoken still saves
                     ' their check states, so the stored values pass through unchanged.
                     Me.lblWebReport.Visible = True

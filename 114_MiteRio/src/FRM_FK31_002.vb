@@ -27,15 +27,15 @@ Public Class FRM_FK31_002
             ' The state is stored as the numeric FormWindowState: 2 (Maximized) reopens maximized,
             ' 1 (Minimized) restores nothing, and any other value restores the saved size and
             ' position.
-            If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strWK) = 0 And strWK <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWK) = 0 And strWK <> "" Then
                 If strWK = CStr(2) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strWK <> CStr(1) Then
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWK) = 0 And strWK <> "" Then Me.Width = CInt(strWK)
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWK) = 0 And strWK <> "" Then Me.Height = CInt(strWK)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWK) = 0 And strWK <> "" Then Me.Width = CInt(strWK)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWK) = 0 And strWK <> "" Then Me.Height = CInt(strWK)
                     ' Top and Left only take effect because StartPosition is Manual.
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWK) = 0 And strWK <> "" Then Me.Top = CInt(strWK)
-                    If IniFileWriter.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWK) = 0 And strWK <> "" Then Me.Left = CInt(strWK)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWK) = 0 And strWK <> "" Then Me.Top = CInt(strWK)
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWK) = 0 And strWK <> "" Then Me.Left = CInt(strWK)
                 End If
             End If
 
@@ -120,11 +120,11 @@ Public Class FRM_FK31_002
 
     Private Sub FRM_FK31_002_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Writes the enum's number, e.g. Maximized writes "2", which the constructor reads back.
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileWriter.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
     End Sub
 
     'クリックされたセルを取得・終了

@@ -28,7 +28,7 @@ Module MDL_DL11_Main
 
     Private m_mutex As System.Threading.Mutex
 
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     ''' <summary>
     ''' These keys pair by index with m_iniKeyPrinterNm, so keep both arrays in the same order.

@@ -151,7 +151,7 @@ Module SalesPrintData
             NounyuNm_Like = ""                  '抽出条件  納品(入)先名（部分一致）
 
             ' With the login-office option, the search starts limited to the user's own office.
-            If gunyKNSK_INIT_JIGYOU = AppDefs.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 JigyouCd = gstrInpJigyou
             Else
                 JigyouCd = ""                       '抽出条件  事業所コード
@@ -422,7 +422,7 @@ Module SalesPrintData
     '   機能      : 売上データから得意先の納品書区分を検索する
     '   機能説明  : 
     '---------------------------------------------------------------------------------------
-    Public Function SearchNhnPrnFl(PI_DataNo As String, ByRef PI_NhnPrnFl As AppDefs.genmNhnPrnFl, ByRef PO_ErrMsg As String) As Integer
+    Public Function SearchNhnPrnFl(PI_DataNo As String, ByRef PI_NhnPrnFl As FKDef.genmNhnPrnFl, ByRef PO_ErrMsg As String) As Integer
 
         ' Reads the customer's NHN_PRN_FL for one sales slip into PI_NhnPrnFl through ByRef. It
         ' returns 0 on success, -255 on failure, or Com01Err.Inv when no row is found.

@@ -98,7 +98,7 @@ Public Class FRM_DL21_002
             ' and this bound together.
             For intCnt = 0 To 0
                 '印刷の入力された選択項目をINIファイルに保持する
-                Call Com05.Com05_IniSet(SystemFramework.gstrMyPgIniFullPath,
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
                                         Replace(Me.Name, "002", "001"),
                                         MDL_DL21_Main.m_iniKeyPrinterNm(intCnt),
                                         m_cboPrinter(intCnt).SelectedItem.Text)
@@ -209,7 +209,7 @@ Public Class FRM_DL21_002
 
                 '印刷の選択項目が保持されてるINIファイルを読込プリンター選択項目を行い
                 '読込NG（該当プリンターがないなど）の場合は従来のシステムデフォルトプリンター
-                If Com05.Com05_IniGet(SystemFramework.gstrMyPgIniFullPath,
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath,
                                       Replace(Me.Name, "002", "001"),
                                       MDL_DL21_Main.m_iniKeyPrinterNm(intLoopCnt),
                                       strBuf) = 0 And strBuf <> "" Then
@@ -317,7 +317,7 @@ Public Class FRM_DL21_002
                 chkInjiHinNm2.Checked = .PrintItemName2
                 ' The designer caption is replaced by the system-wide title for the second item
                 ' name.
-                chkInjiHinNm2.Text = SystemFramework.gstrKIKAKU_TITLE
+                chkInjiHinNm2.Text = FK01.gstrKIKAKU_TITLE
 
                 '受注NO：自
                 txtJyuNoFr.Text = .OrderNoFrom

@@ -25,7 +25,7 @@ Module MDL_DL21_Main
     Public m_Joken As OrderSlipReport.Joken = Nothing
 
     '処理中画面
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     'INI-キー
     Public m_iniKeyPrinterNm() As String = {

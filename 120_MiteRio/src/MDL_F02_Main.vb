@@ -49,17 +49,17 @@ Module MDL_F02_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 ''PGID設定
-                AppGlobals.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 ''初期処理
-                If AppGlobals.FK01_Initialize(True, strErrMessage) <> 0 Then
+                If FK01.FK01_Initialize(True, strErrMessage) <> 0 Then
                     ' The message from initialization is shown in Finally. FK01_Finalize is not
                     ' called on this path.
                     Exit Try
                 End If
 
                 ''起動ログ出力
-                Call AppGlobals.FK01_WriteOpeLog("起動", "")
+                Call FK01.FK01_WriteOpeLog("起動", "")
 
                 ''開始処理登録画面をコール
                 Dim frmKaisi As New OpeningStockForm()
@@ -72,7 +72,7 @@ Module MDL_F02_Main
                 End If
 
                 ''後処理
-                Call AppGlobals.FK01_Finalize()
+                Call FK01.FK01_Finalize()
             End If
         Catch ex As Exception
             'トレース情報の取得

@@ -8,7 +8,7 @@ Imports System.ComponentModel
 ''' </summary>
 ''' <remarks></remarks>
 Public Class OpeningStockForm
-    Inherits BaseInventoryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' FormのMode
@@ -49,7 +49,7 @@ Public Class OpeningStockForm
     Private Const C_STYLENAME_SUR As String = "stySur"          '数量
     Private Const C_STYLENAME_JUR As String = "styJur"          '重量
 
-    Private m_hin_LotFl As AppDefinitions.genmLotFl = Nothing         '商品.ロット品フラグ
+    Private m_hin_LotFl As FKDef.genmLotFl = Nothing         '商品.ロット品フラグ
 
     ''' <summary>
     ''' This is the last in-range cell passed to ShowEditor. ResizeEditor, HideEditor and the key
@@ -95,7 +95,7 @@ Public Class OpeningStockForm
             If SetSpdDefine() <> 0 Then Exit Sub
 
             '在庫開始日の表示
-            lblZaikoKaisiYmd.Text = DateFormatter.Com06_DayFmt(AppGlobals.gunyZAIKO_KAISI_YMD)
+            lblZaikoKaisiYmd.Text = Com06.Com06_DayFmt(FK01.gunyZAIKO_KAISI_YMD)
             ' This clears the designer's sample codes, and CdCheck then runs on the empty value.
             txtHinCd.Text = ""
             txtHinCd.CdCheck()
@@ -135,13 +135,13 @@ Public Class OpeningStockForm
         Try
 
             '画面タイトルバーの表示
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, errMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, errMsg) < 0 Then Exit Sub
 
             'ショートカットキー設定
-            ControlHelpers.SetShortcuts(Me, GcShortcut1, New String() {"txtSoukoCd", "txtItiranDate", "txtItiranNum"}, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() {"txtSoukoCd", "txtItiranDate", "txtItiranNum"}, True)
 
             '--------- 前回起動時の状態を復元 ここから -------------------------------------
-            If FileCheckUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", wkStr) = 0 And wkStr <> "" Then
                 ' FormWindowState is Normal 0, Minimized 1, Maximized 2, and FormClosing stores it
                 ' as a number, so "2" means maximized. A maximized or minimized state skips
                 ' restoring the size and position.
@@ -149,18 +149,18 @@ Public Class OpeningStockForm
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf wkStr <> CStr(FormWindowState.Minimized) Then
                     '最大化、最小化以外
-                    If FileCheckUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", wkStr) = 0 And wkStr <> "" Then
                         ' CInt throws on a non-numeric entry, and the Catch then switches to
                         ' InitErr.
                         Me.Width = CInt(wkStr)
                     End If
-                    If FileCheckUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", wkStr) = 0 And wkStr <> "" Then
                         Me.Height = CInt(wkStr)
                     End If
-                    If FileCheckUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", wkStr) = 0 And wkStr <> "" Then
                         Me.Top = CInt(wkStr)
                     End If
-                    If FileCheckUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", wkStr) = 0 And wkStr <> "" Then
                         Me.Left = CInt(wkStr)
                     End If
                 End If
@@ -168,7 +168,7 @@ Public Class OpeningStockForm
             '--------- 前回起動時の状態に復元 ここまで -------------------------------------
 
 
-            If AppGlobals.gunyZAIKO_KAISI_YMD = "" Then
+            If FK01.gunyZAIKO_KAISI_YMD = "" Then
                 ' With no stock start date set, InitErr hides pnl1 and puts every function key out
                 ' of use. The message appears in Finally.
                 errMsg = "在庫開始日が設定されていません。「システム」-「運用設定」から在庫開始日を設定してください"
@@ -212,21 +212,21 @@ Public Class OpeningStockForm
         End If
 
         'ログ出力
-        AppGlobals.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         '--------- 今回の状態を保存 ここから -------------------------------------
-        FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-        FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CInt(Me.Width))
-        FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CInt(Me.Height))
-        FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CInt(Me.Top))
-        FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CInt(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CInt(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CInt(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CInt(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CInt(Me.Left))
         '--------- 今回の状態を保存 ここまで -------------------------------------
 
     End Sub
 
     Private Sub OpeningStockForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         'コンボを開いていない時にF1で一覧表示
-        If ControlHelpers.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
 
         '画面使用可能時に有効なキーを処理
         If Me.Enabled = False Then Exit Sub
@@ -260,8 +260,8 @@ Public Class OpeningStockForm
                 ' This finds only items with SiyoOn, although the box is set to SiyoAll. A code
                 ' that is not found is cleared, and m_hin_LotFl keeps the flag of the last item
                 ' found.
-                If ItemSearch.FK02_Search_Hin(Me.txtHinCd.Text, False, ItemSearch.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0) = 0 Then
-                    m_hin_LotFl = ItemSearch.gusrFK02_Hin.LOT_FL
+                If FK02.FK02_Search_Hin(Me.txtHinCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0) = 0 Then
+                    m_hin_LotFl = FK02.gusrFK02_Hin.LOT_FL
                 Else
                     Me.txtHinCd.Text = ""
                 End If
@@ -322,10 +322,10 @@ Public Class OpeningStockForm
                                           , CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
                 ' Quantity and weight share ±9999999 and differ only in the number of decimals
                 ' shown.
-                If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_SUR, AppGlobals.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0 _
+                If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0 _
                                           , True, errMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center _
                                           , CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
-                If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_JUR, AppGlobals.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0 _
+                If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0 _
                                           , True, errMsg, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center _
                                           , CType(2, FarPoint.Win.Spread.CellType.LeadingZero)) <> 0 Then Exit Try
 
@@ -337,7 +337,7 @@ Public Class OpeningStockForm
 
                     ' The header text for column 3 comes from AppGlobals.gstrHIN_BNR1, replacing
                     ' the designer label.
-                    .Columns(enmCol.HinBnrNm1).Label = AppGlobals.gstrHIN_BNR1
+                    .Columns(enmCol.HinBnrNm1).Label = FK01.gstrHIN_BNR1
 
                     '*** 非表示にする列見出し
                     .Columns(enmCol.HenkoFlg).Visible = False
@@ -456,7 +456,7 @@ Public Class OpeningStockForm
                     txtHinCd.ReadOnly = True
                     txtSoukoCd.ReadOnly = True
                     chkOnlyDataAri.Enabled = False
-                    chkOnlyDataAri.BackColor = ControlHelpers.lockedBackColor
+                    chkOnlyDataAri.BackColor = CtlDef.lockedBackColor
 
                     ShowButton.Enabled = False
 
@@ -715,7 +715,7 @@ Public Class OpeningStockForm
                 With txtItiranNum
                     ' The 7 matches the seven nines of ±9999999, the same range as the stySur
                     ' style in SetSpdDefine. Decimals follow gKetaSUR_SYOSU_DISP.
-                    .SetInputFields(7, AppGlobals.gKetaSUR_SYOSU_DISP, "")
+                    .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
                     .orgMaxValue = 9999999D
                     .orgMinValue = -9999999D
                 End With
@@ -723,7 +723,7 @@ Public Class OpeningStockForm
 
             Case enmCol.StKaznJur
                 With txtItiranNum
-                    .SetInputFields(7, AppGlobals.gKetaJUR_SYOSU_DISP, "")
+                    .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
                     .orgMaxValue = 9999999D
                     .orgMinValue = -9999999D
                 End With
@@ -819,7 +819,7 @@ Public Class OpeningStockForm
                     '日付
                     If Replace(Trim(.Cells(m_curRow, m_curCol).Text), "/", "") <> Trim(m_curEditor.Text) Then
                         flg = True
-                        .Cells(m_curRow, m_curCol).Text = DateFormatter.Com06_DayFmt(Trim(m_curEditor.Text))
+                        .Cells(m_curRow, m_curCol).Text = Com06.Com06_DayFmt(Trim(m_curEditor.Text))
                     End If
 
                 Else
@@ -834,7 +834,7 @@ Public Class OpeningStockForm
                     ' HenkoFlg is the hidden column 0. DbKousin writes only rows whose flag
                     ' converts to 1, so a value changed without setting "1" here is never saved.
                     .Cells(m_curRow, enmCol.HenkoFlg).Value = "1"
-                    .RowHeader.Rows(m_curRow).BackColor = AppGlobals.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                     ' This is the only place that switches to KakuteiChangeed, where F5 becomes
                     ' usable. FormClosing, FncShowItiran and SubF6Syori check btnF5.Enabled before
                     ' discarding the list.
@@ -934,7 +934,7 @@ Public Class OpeningStockForm
         Dim nextCol As Integer
 
         Try
-            If ControlHelpers.GetCustomControlIsDroppedDown(sender) Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then
             Else
                 Select Case e.KeyCode
                     Case Keys.Enter
@@ -1153,13 +1153,13 @@ Public Class OpeningStockForm
             End If
 
             'ログ出力
-            AppGlobals.FK01_WriteOpeLog("表示", "在庫開始日: " & lblZaikoKaisiYmd.Text _
+            FK01.FK01_WriteOpeLog("表示", "在庫開始日: " & lblZaikoKaisiYmd.Text _
                                   & ", 倉庫コード：" & Me.txtSoukoCd.Text _
                                   & ", 商品コード: " & Me.txtHinCd.Text.Trim)
 
             If Me.txtHinCd.Text <> "" Then
                 'LOT商品の場合、警告
-                If m_hin_LotFl = AppDefinitions.genmLotFl.Lot Then
+                If m_hin_LotFl = FKDef.genmLotFl.Lot Then
                     MessageBox.Show("開始在庫登録ではLOT商品の在庫を登録することはできません", "開始在庫登録", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Me.ActiveControl = txtHinCd
                     Exit Try
@@ -1261,7 +1261,7 @@ Public Class OpeningStockForm
             If CInt(e.Result) < 0 Then
                 'システムエラーでトップメニューに戻る（終了）
                 SubChangeMode(MyMode.InitErr)
-                Call AppGlobals.FK01_FncToTopGamenEx(Me.Handle, errMsg)
+                Call FK01.FK01_FncToTopGamenEx(Me.Handle, errMsg)
                 Exit Try
             End If
 
@@ -1366,7 +1366,7 @@ Public Class OpeningStockForm
             End If
 
             'ログ出力
-            AppGlobals.FK01_WriteOpeLog("登録", "在庫開始日: " & lblZaikoKaisiYmd.Text _
+            FK01.FK01_WriteOpeLog("登録", "在庫開始日: " & lblZaikoKaisiYmd.Text _
                                   & ", 倉庫コード：" & Me.txtSoukoCd.Text _
                                   & ", 商品コード: " & Me.txtHinCd.Text.Trim)
 
@@ -1680,7 +1680,7 @@ Public Class OpeningStockForm
             ' Only -255 counts as failure here. DbKousin returns either -255 or 0.
             If CInt(e.Result) = -255 Then
                 'システムエラーでトップメニューに戻る（終了）
-                Call AppGlobals.FK01_FncToTopGamenEx(Me.Handle, errMsg)
+                Call FK01.FK01_FncToTopGamenEx(Me.Handle, errMsg)
             Else
 
                 '一覧クリア

@@ -65,11 +65,11 @@ Module StockDataAccess
             strSQL.AppendLine(" LEFT JOIN M51_HIN_BNR AS M51 ON ")
             strSQL.AppendLine(" M51.HIN_BNR_KBN = '1' AND ")
             strSQL.AppendLine(" M51.HIN_BNR_CD = M52.HIN_BNR_CD1 AND ")
-            strSQL.AppendLine(" M51.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M51.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             ' M50 is joined on company only, so every product pairs with every warehouse. A
             ' product appears once per warehouse even without stock data.
             strSQL.AppendLine(" LEFT JOIN M50_SOUKO AS M50 ON ")
-            strSQL.AppendLine(" M50.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN R31_SOUKO_HIN AS R31 ON ")
             ' The opening stock row is the one with empty DEN_BNR_CD and DATA_NO 0, the same
             ' values Write_R31_SOUKO_HIN deletes and inserts.
@@ -77,7 +77,7 @@ Module StockDataAccess
             strSQL.AppendLine(" R31.DATA_NO = 0 AND ")
             strSQL.AppendLine(" R31.HIN_CD = M52.HIN_CD AND ")
             strSQL.AppendLine(" R31.SOUKO_CD = M50.SOUKO_CD AND ")
-            strSQL.AppendLine(" R31.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            strSQL.AppendLine(" R31.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE ")
             ' Each optional condition ends in AND, so the company condition must stay last with no
             ' trailing AND.
@@ -97,12 +97,12 @@ Module StockDataAccess
             If m_Joken.HinCd <> "" Then
                 strSQL.AppendLine(" M52.HIN_CD = '" & m_Joken.HinCd.Replace("'", "''") & "' AND ")
             End If
-            strSQL.AppendLine(" M52.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
             strSQL.AppendLine(" ORDER BY M50.SOUKO_CD, M52.HIN_CD ASC")
 
 
             '' SQL(SELECT)実行
-            If AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "在庫登録データの読み込みに失敗しました"
                 Exit Try
             End If
@@ -145,7 +145,7 @@ Module StockDataAccess
             PO_ErrMsg = ""
 
             ''トランザクション開始
-            intRtn = AppGlobals.gcnnMain.BeginTrans
+            intRtn = FK01.gcnnMain.BeginTrans
             If intRtn <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
@@ -167,11 +167,11 @@ Module StockDataAccess
                 strSQL.AppendLine("DEN_BNR_CD ='' AND DENKU_CD ='' AND DATA_NO =0 AND ")
                 strSQL.AppendLine(" HIN_CD = '" & strHinCd.Replace("'", "''") & "' AND ")
                 strSQL.AppendLine(" SOUKO_CD = '" & CStr(drNew("SOUKO_CD")).Replace("'", "''") & "' AND ")
-                strSQL.AppendLine(" KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+                strSQL.AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 ' The affected count in intExec is not checked, so deleting nothing (no earlier
                 ' row) is not an error.
-                intRtn = AppGlobals.gcnnMain.RunSql(strSQL.ToString, intExec)
+                intRtn = FK01.gcnnMain.RunSql(strSQL.ToString, intExec)
                 If intRtn < 0 Then
                     If intRtn = Com01Def.Com01Err.LockErr Then  ''ロック
                         PO_ErrMsg = "他端末または自端末で処理中のため、既存在庫登録ﾃﾞｰﾀの削除に失敗しました。"
@@ -205,7 +205,7 @@ Module StockDataAccess
                     strSQL.AppendLine(" INPMAN, ")
                     strSQL.AppendLine(" CNTER ")
                     strSQL.AppendLine(") VALUES (")
-                    strSQL.AppendLine(" '" & AppGlobals.gstrKaiCd & "', ")
+                    strSQL.AppendLine(" '" & FK01.gstrKaiCd & "', ")
                     strSQL.AppendLine(" '" & CStr(drNew("SOUKO_CD")).Trim.Replace("'", "''") & "', ")
                     strSQL.AppendLine(" '" & strHinCd.Replace("'", "''") & "', ")
                     ' Lot number 0 and empty lot code, because only products with LOT_FL = 0 are
@@ -214,8 +214,8 @@ Module StockDataAccess
                     strSQL.AppendLine(" '', ")
                     ' Both dates are set to the stock start date held in
                     ' AppGlobals.gunyZAIKO_KAISI_YMD.
-                    strSQL.AppendLine(" '" & AppGlobals.gunyZAIKO_KAISI_YMD & "', ")
-                    strSQL.AppendLine(" '" & AppGlobals.gunyZAIKO_KAISI_YMD & "', ")
+                    strSQL.AppendLine(" '" & FK01.gunyZAIKO_KAISI_YMD & "', ")
+                    strSQL.AppendLine(" '" & FK01.gunyZAIKO_KAISI_YMD & "', ")
                     ' Empty DEN_BNR_CD, DATA_NO 0 and empty DENKU_CD mark this as the opening row
                     ' and must match the DELETE key above.
                     strSQL.AppendLine(" '', ")
@@ -226,13 +226,13 @@ Module StockDataAccess
                     strSQL.AppendLine(" " & CDec(drNew("SUR")) & ", ")
                     strSQL.AppendLine(" " & CDec(drNew("JUR")) & ", ")
                     strSQL.AppendLine(" " & CDec(drNew("ZEIOFF")) & ", ")
-                    strSQL.AppendLine(" '" & AppGlobals.gcnnMain.GetSvrTime(False) & "' , ")
-                    strSQL.AppendLine(" '" & AppGlobals.gcnnMain.GetSvrTime(False) & "' , ")
-                    strSQL.AppendLine(" '" & AppGlobals.gstrInpMan & "' , ")
+                    strSQL.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "' , ")
+                    strSQL.AppendLine(" '" & FK01.gcnnMain.GetSvrTime(False) & "' , ")
+                    strSQL.AppendLine(" '" & FK01.gstrInpMan & "' , ")
                     strSQL.AppendLine(" 0 ")
                     strSQL.AppendLine(")")
 
-                    intRtn = AppGlobals.gcnnMain.RunSql(strSQL.ToString, 0)
+                    intRtn = FK01.gcnnMain.RunSql(strSQL.ToString, 0)
                     If intRtn < 0 Then
                         ' The delete ran in this transaction, so a duplicate key means another
                         ' process inserted the same row in the meantime.
@@ -254,7 +254,7 @@ Module StockDataAccess
             Next
 
             ''コミット
-            AppGlobals.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             IsTranced = False
             Ret = 0
 
@@ -269,7 +269,7 @@ Module StockDataAccess
         Finally
             ''エラーの場合にロールバック
             If Not (Ret = 0) And IsTranced Then
-                AppGlobals.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 IsTranced = False
             End If
         End Try
@@ -306,10 +306,10 @@ Module StockDataAccess
             strSQL.AppendLine(" M52_HIN AS M52 ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & 1 & " AND ")   '在庫要否:1（在庫管理する）
-            strSQL.AppendLine(" M52.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M52.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             '' SQL実行
-            If AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "M52_HIN") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "M52_HIN") < 0 Then
                 PO_ErrMsg = "商品マスタの読み込みに失敗しました"
                 Exit Try
             End If
@@ -352,10 +352,10 @@ Module StockDataAccess
             strSQL.AppendLine("FROM ")
             strSQL.AppendLine(" M50_SOUKO AS M50 ")
             strSQL.AppendLine("WHERE ")
-            strSQL.AppendLine(" M50.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' ")
+            strSQL.AppendLine(" M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             '' SQL実行
-            If AppGlobals.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "M52_HIN") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "M52_HIN") < 0 Then
                 PO_ErrMsg = "商品マスタの読み込みに失敗しました"
                 Exit Try
             End If

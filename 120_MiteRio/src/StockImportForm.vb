@@ -10,7 +10,7 @@ Public Class StockImportForm
     Private m_ExcelType As Type = Nothing            ' Excel.Application型
     Private m_hinDs As DataSet
     Private m_soukoDs As DataSet
-    Private m_frmSyori As ProgressDialog = Nothing   ' プログレスバー表示中画面
+    Private m_frmSyori As FRM_COM09_001 = Nothing   ' プログレスバー表示中画面
 #End Region
 
 #Region "FRM_F02_003_Load フォームロード"
@@ -19,16 +19,16 @@ Public Class StockImportForm
         Dim strValue As String = ""
         Try
 
-            Call ControlHelpers.SetShortcuts(Me, Me.GcShortcut1, New String() {"txtFilePath"}, True)
+            Call CtlDef.SetShortcuts(Me, Me.GcShortcut1, New String() {"txtFilePath"}, True)
 
             '// 前回終了時のパスをセットする
-            If FileCheckUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath", strValue) = 0 And strValue <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath", strValue) = 0 And strValue <> "" Then
                 Me.txtFilePath.Text = strValue
             Else
                 Me.txtFilePath.Text = ""
             End If
 
-            If FileCheckUtil.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "From2", strValue) = 0 And strValue = "1" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "From2", strValue) = 0 And strValue = "1" Then
                 Me.chkFrom2.Checked = True
             Else
                 Me.chkFrom2.Checked = False
@@ -82,11 +82,11 @@ Public Class StockImportForm
     ''' <remarks></remarks>
     Private Sub FRM_F02_003_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Settings are saved on every close, whether by cancel, Esc or after a successful import.
-        Call FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "FilePath", Me.txtFilePath.Text)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "FilePath", Me.txtFilePath.Text)
         If Me.chkFrom2.Checked = True Then
-            Call FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "From2", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "From2", "1")
         Else
-            Call FileCheckUtil.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "From2", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "From2", "0")
         End If
 
         Try
@@ -170,7 +170,7 @@ Public Class StockImportForm
             Me.txtFilePath.Text = Trim(Me.txtFilePath.Text)
 
             'ファイル存在チェック
-            If FileCheckUtil.Com05_CheckFileExist(Me.txtFilePath.Text, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(Me.txtFilePath.Text, False) <> 0 Then
                 strErrMsg = "指定されたファイルがありません"
                 Me.ActiveControl = Me.txtFilePath
                 ' Exit Try still runs Finally, which shows the message.
@@ -225,7 +225,7 @@ Public Class StockImportForm
         Try
             PO_ErrMsg = ""
 
-            m_frmSyori = New ProgressDialog(Me, True, {"インポート処理中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"インポート処理中"})
 
             m_frmSyori.SetBarValue(10000, 0, 0)
             m_frmSyori.CountUp(0)
@@ -505,7 +505,7 @@ ExitProc:
         Dim strPath As String = ""
         Dim strFileNm As String = ""
 
-        Call FileCheckUtil.Com05_PathSeparate(Trim(Me.txtFilePath.Text), strPath, strFileNm)
+        Call Com05.Com05_PathSeparate(Trim(Me.txtFilePath.Text), strPath, strFileNm)
         '出力先のInitialDirectoryプロパティとFileNameプロパティを設定
         Me.FileDialog.FileName = strFileNm
         'InitialDirectoryプロパティに指定しないと、
@@ -514,7 +514,7 @@ ExitProc:
             Me.FileDialog.InitialDirectory = strPath
         Else
             ' With no folder in the box, the dialog starts in the application's temp folder.
-            Me.FileDialog.InitialDirectory = AppGlobals.gstrMyTmpDirNm
+            Me.FileDialog.InitialDirectory = FK01.gstrMyTmpDirNm
         End If
         Me.FileDialog.Filter = "テキストファイル(*.txt)|*.txt|すべてのファイル(*.*)|*.*"
         Me.FileDialog.FilterIndex = 1

@@ -327,13 +327,13 @@ Module CostRecalcModule
 
         Dim WW_DsWk As DataSet = Nothing
         Dim WW_DsZaiko As DataSet = Nothing
-        Dim WW_COM01ERR As CommonDefinitions.Com01Err
+        Dim WW_COM01ERR As Com01Def.Com01Err
         Dim WW_Trn As Boolean = False
-        Dim WW_Frm09_00101 As ProgressDialog = Nothing
+        Dim WW_Frm09_00101 As FRM_COM09_001 = Nothing
         Dim WW_RirekiListRowIdx As Integer
         Dim WW_SvrDateTime As String
-        Dim WW_KikanFrom As Date = DateFormatter.Com06_ToDate(g_strKikanFrom, DateFormatter.DATESTR_TYPE.YMD)
-        Dim WW_KikanTo As Date = DateFormatter.Com06_ToDate(g_strKikanTo, DateFormatter.DATESTR_TYPE.YMD)
+        Dim WW_KikanFrom As Date = Com06.Com06_ToDate(g_strKikanFrom, Com06.DATESTR_TYPE.YMD)
+        Dim WW_KikanTo As Date = Com06.Com06_ToDate(g_strKikanTo, Com06.DATESTR_TYPE.YMD)
         ' The day count includes both ends: a period from the 1st to the 3rd gives 3 passes.
         ' g_strKikanFrom and g_strKikanTo must parse as YMD strings.
         Dim WW_DayCntWK As Integer = DateDiff(DateInterval.DayOfYear, WW_KikanFrom, WW_KikanTo) + 1
@@ -361,7 +361,7 @@ Module CostRecalcModule
             m_LstInsertWk_Uri.Clear()
 
             '確認フォーム設定
-            WW_Frm09_00101 = New ProgressDialog(PI_OwnerForm, True, {PI_NoticeMsg})
+            WW_Frm09_00101 = New FRM_COM09_001(PI_OwnerForm, True, {PI_NoticeMsg})
 
             '●重要な条件は、対象期間内の入荷、移動、出荷、生産データの商品コードが見つかった商品コードに対してのみ
             '　原価の再計算をするということ
@@ -375,7 +375,7 @@ Module CostRecalcModule
                 ' when monthly cumulative data exists. No rows (Inv) is accepted and leaves an
                 ' empty table, so monthly-average lines then price at 0 and are left unchanged.
                 Select Case gcnnMain.ExecuteAdapter(WW_ZaikoSql, WW_DsZaiko, "")
-                    Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                         m_ZaikoTbl = WW_DsZaiko.Tables(0)
                     Case Else
                         PO_ErrMsg = "月別平均単価の取得に失敗しました"
@@ -1528,7 +1528,7 @@ Module CostRecalcModule
                                 ByRef PO_SeekSoukoMSoukoMovingAvg As Integer,
                                 ByRef PO_ErrMsg As String) As Integer
         Dim WW_FNC_RtnCode As Integer = -255
-        Dim WW_COM01ERR As CommonDefinitions.Com01Err
+        Dim WW_COM01ERR As Com01Def.Com01Err
         Dim WW_ds As DataSet = Nothing
         Dim WW_TblRow As DataRow
         Dim WW_Hd As NskHeader = Nothing
@@ -1542,7 +1542,7 @@ Module CostRecalcModule
             WW_ds = New DataSet
             WW_COM01ERR = gcnnMain.ExecuteAdapter(PI_Sql, WW_ds, "")
             If WW_COM01ERR <> 0 Then
-                If WW_COM01ERR = CommonDefinitions.Com01Err.Inv Then
+                If WW_COM01ERR = Com01Def.Com01Err.Inv Then
                     '抽出結果が存在しない場合
                     WW_FNC_RtnCode = 0
                     Exit Try
@@ -1672,7 +1672,7 @@ Module CostRecalcModule
                                 ByRef PO_SeekSoukoMSoukoMovingAvg As Integer,
                                 ByRef PO_ErrMsg As String) As Integer
         Dim WW_FNC_RtnCode As Integer = -255
-        Dim WW_COM01ERR As CommonDefinitions.Com01Err
+        Dim WW_COM01ERR As Com01Def.Com01Err
         Dim WW_ds As DataSet = Nothing
         Dim WW_TblRow As DataRow
         Dim WW_Hd As typUriHd = Nothing
@@ -1686,7 +1686,7 @@ Module CostRecalcModule
             WW_ds = New DataSet
             WW_COM01ERR = gcnnMain.ExecuteAdapter(PI_Sql, WW_ds, "")
             If WW_COM01ERR <> 0 Then
-                If WW_COM01ERR = CommonDefinitions.Com01Err.Inv Then
+                If WW_COM01ERR = Com01Def.Com01Err.Inv Then
                     '抽出結果が存在しない場合
                     WW_FNC_RtnCode = 0
                     Exit Try
@@ -1806,7 +1806,7 @@ Module CostRecalcModule
                                 ByRef PO_SeekSoukoMSoukoMovingAvg As Integer,
                                 ByRef PO_ErrMsg As String) As Integer
         Dim WW_FNC_RtnCode As Integer = -255
-        Dim WW_COM01ERR As CommonDefinitions.Com01Err
+        Dim WW_COM01ERR As Com01Def.Com01Err
         Dim WW_ds As DataSet = Nothing
         Dim WW_TblRow As DataRow
         Dim WW_Hd As PrdHeader = Nothing
@@ -1820,7 +1820,7 @@ Module CostRecalcModule
             WW_ds = New DataSet
             WW_COM01ERR = gcnnMain.ExecuteAdapter(PI_Sql, WW_ds, "")
             If WW_COM01ERR <> 0 Then
-                If WW_COM01ERR = CommonDefinitions.Com01Err.Inv Then
+                If WW_COM01ERR = Com01Def.Com01Err.Inv Then
                     '抽出結果が存在しない場合
                     WW_FNC_RtnCode = 0
                     Exit Try
@@ -1958,7 +1958,7 @@ Module CostRecalcModule
                                        ByRef PO_ErrMsg As String) As Integer
 
         Dim WW_FNC_RtnCode As Integer = -255
-        Dim WW_COM01ERR As CommonDefinitions.Com01Err
+        Dim WW_COM01ERR As Com01Def.Com01Err
         Dim WW_Sb As New System.Text.StringBuilder
         Dim WW_Sql As String = ""
         Dim WW_Sql_Ruikei As String
@@ -2019,7 +2019,7 @@ Module CostRecalcModule
             Select Case WW_COM01ERR
                 ' No rows counts as success. m_dsRuikei then holds an empty table, and
                 ' CalcSoukoAvgTnk returns 0 prices for every lookup.
-                Case CommonDefinitions.Com01Err.Ok, CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     WW_FNC_RtnCode = 0
                 Case Else
                     PO_ErrMsg = "倉庫商品累計の読み込みに失敗しました。"
@@ -2160,7 +2160,7 @@ Module CostRecalcModule
                                 ByRef PO_ErrMsg As String) As Integer
 
         Dim WW_FNC_RtnCode As Integer = -255
-        Dim WW_COM01ERR As CommonDefinitions.Com01Err
+        Dim WW_COM01ERR As Com01Def.Com01Err
         Dim WW_ds As DataSet = Nothing
         Dim WW_Sb As New System.Text.StringBuilder
         Dim WW_TblRow As DataRow
@@ -2182,7 +2182,7 @@ Module CostRecalcModule
             WW_COM01ERR = gcnnMain.ExecuteAdapter(WW_Sb.ToString, WW_ds, "")
 
             If WW_COM01ERR <> 0 Then
-                If WW_COM01ERR = CommonDefinitions.Com01Err.Inv Then
+                If WW_COM01ERR = Com01Def.Com01Err.Inv Then
                     WW_FNC_RtnCode = 0
                     Exit Try    '抽出結果が存在しない場合
                 Else
@@ -2237,7 +2237,7 @@ Module CostRecalcModule
                                    ByRef PO_ErrMsg As String) As Integer
 
         Dim WW_FNC_RtnCode As Integer = -255
-        Dim WW_COM01ERR As CommonDefinitions.Com01Err
+        Dim WW_COM01ERR As Com01Def.Com01Err
         Dim WW_ds As DataSet = Nothing
         Dim WW_Sb As New System.Text.StringBuilder
         Dim WW_TblRow As DataRow
@@ -2280,7 +2280,7 @@ Module CostRecalcModule
             WW_COM01ERR = gcnnMain.ExecuteAdapter(WW_Sb.ToString, WW_ds, "")
 
             If WW_COM01ERR <> 0 Then
-                If WW_COM01ERR = CommonDefinitions.Com01Err.Inv Then
+                If WW_COM01ERR = Com01Def.Com01Err.Inv Then
                     WW_FNC_RtnCode = 0
                     Exit Try        '抽出結果が存在しない場合
                 Else
@@ -3062,11 +3062,11 @@ Module CostRecalcModule
 
         Dim WW_Sb As New System.Text.StringBuilder
         Dim WW_FNC_RtnCode As Integer = -255
-        Dim WW_Frm09_00201 As ProgressDialog = Nothing
+        Dim WW_Frm09_00201 As FRM_COM09_001 = Nothing
 
         Try
             '確認フォーム設定
-            WW_Frm09_00201 = New ProgressDialog(PI_OwnerForm, True, {PI_NoticeMsg})
+            WW_Frm09_00201 = New FRM_COM09_001(PI_OwnerForm, True, {PI_NoticeMsg})
 
             PO_ErrMsg = ""
 

@@ -698,7 +698,7 @@ Partial Public Class FRM_F10_001
 
             '原価再計算関連
             If chkRecalcGenka.Checked = True Then
-                m_frmSyori = New ProgressDialog(Me, False, New String() {"原価再計算"})
+                m_frmSyori = New FRM_COM09_001(Me, False, New String() {"原価再計算"})
                 m_frmSyori.SetBarValue(1, 0, 0)
                 m_frmSyori.CountUp(0)
 
@@ -801,7 +801,7 @@ Partial Public Class FRM_F10_001
                 sql1.Length = 0
                 ' Stores the chosen yyyyMM as the last recalculated month; single quotes are
                 ' doubled before the values go into the SQL text.
-                sql1.AppendLine("UPDATE C15_UNYO SET UNYO_VAL ='" & txtYM.Text.Replace("'", "''") & "' WHERE UNYO_KEY ='RECALCGENKA_END_YM' AND KAISYA_CD ='" & AppGlobals.gstrKaiCd.Replace("'", "''") & "'　  ")
+                sql1.AppendLine("UPDATE C15_UNYO SET UNYO_VAL ='" & txtYM.Text.Replace("'", "''") & "' WHERE UNYO_KEY ='RECALCGENKA_END_YM' AND KAISYA_CD ='" & FK01.gstrKaiCd.Replace("'", "''") & "'　  ")
                 If gcnnMain.RunSql(sql1.ToString, 0) <> 0 Then
                     sErrMsg = "原価再計算日時の更新に失敗しました"
                     Exit Sub

@@ -133,7 +133,7 @@ PROC_EXIT:
         Dim iRtn As Integer = -255
         Dim strWHERE As String
 
-        Dim rtCom01 As CommonDefinitions.Com01Err
+        Dim rtCom01 As Com01Def.Com01Err
 
         Dim ds As New DataSet
 
@@ -177,7 +177,7 @@ PROC_EXIT:
             If rtCom01 <> 0 Then
                 ' No matching rows returns 15 with no message, which is distinct from a query
                 ' failure.
-                If rtCom01 = CommonDefinitions.Com01Err.Inv Then
+                If rtCom01 = Com01Def.Com01Err.Inv Then
                     '対象データなし
                     iRtn = 15
                 Else

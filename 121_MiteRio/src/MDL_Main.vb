@@ -33,7 +33,7 @@ Public Module MDL_Main
 
     Public g_sYM As String = ""
 
-    Public m_frmSyori As ProgressDialog = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     Public m_CalcGenkaSoukoAVG_Only As Boolean = False
 
@@ -76,16 +76,16 @@ Public Module MDL_Main
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                AppGlobals.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
 
-                If AppGlobals.FK01_Initialize(True, wErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, wErrMsg) <> 0 Then
                     ' On failure, logging and Finalize are skipped, and Finally shows the wErrMsg
                     ' filled by Initialize.
                     Exit Try
                 End If
 
-                AppGlobals.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Dim objForm As FRM_F10_001 = New FRM_F10_001
 
@@ -97,7 +97,7 @@ Public Module MDL_Main
                     Application.Run(objForm)
                 End If
 
-                AppGlobals.FK01_Finalize()
+                FK01.FK01_Finalize()
 
             End If
 

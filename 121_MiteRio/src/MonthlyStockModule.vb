@@ -33,11 +33,11 @@ Module MonthlyStockModule
         Dim strSql As StringBuilder = New StringBuilder
         Dim strKikanFrom As String = ""
 
-        Dim m_frmC01F10_000 As ProgressDialog = Nothing
+        Dim m_frmC01F10_000 As FRM_COM09_001 = Nothing
         Dim blnBeginTrans As Boolean = False
 
         Try
-            m_frmC01F10_000 = New ProgressDialog(PI_OwnerForm, True, {PI_NoticeMsg})
+            m_frmC01F10_000 = New FRM_COM09_001(PI_OwnerForm, True, {PI_NoticeMsg})
 
             PO_ErrMsg = ""
             ' InsertM65_HIN_ZAIKO_TNK reads the month from this module field, so it must be set

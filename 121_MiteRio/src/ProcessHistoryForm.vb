@@ -153,7 +153,7 @@ Public Class ProcessHistoryForm
         '　　　　　　　　　 15 対象データなし
         '---------------------------------------------------------------------
         Dim RtnCode As Integer = -255        'IN:初期値/OUT:処理件数
-        Dim ComErr As CommonDefinitions.Com01Err    '共通関数復帰値退避用
+        Dim ComErr As Com01Def.Com01Err    '共通関数復帰値退避用
         Dim SqlStr As String              'SQL文
         Dim dsDataSet As DataSet = Nothing
 
@@ -181,7 +181,7 @@ Public Class ProcessHistoryForm
             ' The prefix match picks up every key that begins with this text.
             SqlStr += "UNYO_KEY LIKE '月次処理履歴%'  AND "
             ' Single quotes are doubled so the company code cannot end the SQL literal early.
-            SqlStr += "KAISYA_CD ='" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' "
+            SqlStr += "KAISYA_CD ='" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             SqlStr += "ORDER BY  "
             ' Ascending order shows the oldest run first.
             SqlStr += "MNT_YMD  "
@@ -190,12 +190,12 @@ Public Class ProcessHistoryForm
             dsDataSet = New DataSet
 
 
-            ComErr = AppGlobals.gcnnMain.ExecuteAdapter(SqlStr, dsDataSet, "")
+            ComErr = FK01.gcnnMain.ExecuteAdapter(SqlStr, dsDataSet, "")
 
             ' Com01Err.Inv returns 15 with an empty message, so an empty history opens normally;
             ' any other error returns -255 with the screen name as the message.
             If ComErr <> 0 Then
-                If ComErr = CommonDefinitions.Com01Err.Inv Then
+                If ComErr = Com01Def.Com01Err.Inv Then
                     RtnCode = 15
                 Else
                     PO_ErrMsg = C_GAMEN_NAME

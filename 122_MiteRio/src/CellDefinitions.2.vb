@@ -11,22 +11,22 @@ Partial Module CellDefinitions
             End If
             '20200202--------------------------------end
             If .DenYmdFr <> "" Then
-                strSQL.AppendLine(" H.DEN_YMD >= '" & DateFormatter.Com06_ForSql(.DenYmdFr, False) & "' AND ")
+                strSQL.AppendLine(" H.DEN_YMD >= '" & Com06.Com06_ForSql(.DenYmdFr, False) & "' AND ")
             End If
             If .DenYmdTo <> "" Then
-                strSQL.AppendLine(" H.DEN_YMD <= '" & DateFormatter.Com06_ForSql(.DenYmdTo, False) & "' AND ")
+                strSQL.AppendLine(" H.DEN_YMD <= '" & Com06.Com06_ForSql(.DenYmdTo, False) & "' AND ")
             End If
             If .NoukiYmdFr <> "" Then
-                strSQL.AppendLine("H.NOUKI_YMD >= '" & DateFormatter.Com06_ForSql(.NoukiYmdFr, False) & "' AND ")
+                strSQL.AppendLine("H.NOUKI_YMD >= '" & Com06.Com06_ForSql(.NoukiYmdFr, False) & "' AND ")
             End If
             If .NoukiYmdTo <> "" Then
-                strSQL.AppendLine("H.NOUKI_YMD <= '" & DateFormatter.Com06_ForSql(.NoukiYmdTo, False) & "' AND ")
+                strSQL.AppendLine("H.NOUKI_YMD <= '" & Com06.Com06_ForSql(.NoukiYmdTo, False) & "' AND ")
             End If
             If .MeiNoukiYmdFr <> "" Then
-                strSQL.AppendLine("B.NOUKI_YMD >= '" & DateFormatter.Com06_ForSql(.MeiNoukiYmdFr, False) & "' AND ")
+                strSQL.AppendLine("B.NOUKI_YMD >= '" & Com06.Com06_ForSql(.MeiNoukiYmdFr, False) & "' AND ")
             End If
             If .MeiNoukiYmdTo <> "" Then
-                strSQL.AppendLine("B.NOUKI_YMD <= '" & DateFormatter.Com06_ForSql(.MeiNoukiYmdTo, False) & "' AND ")
+                strSQL.AppendLine("B.NOUKI_YMD <= '" & Com06.Com06_ForSql(.MeiNoukiYmdTo, False) & "' AND ")
             End If
             Select Case .NouhinState
                 Case enmJokenNouhin.Zan
@@ -40,33 +40,33 @@ Partial Module CellDefinitions
             ' value there adds no condition. The other fields add a clause for any non-empty
             ' text.
             If Trim(.HtuNoFr) <> "" Then
-                strSQL.AppendLine(" H.HTU_NO >= '" & DateFormatter.Com06_ForSql(.HtuNoFr, False) & "' AND ")
+                strSQL.AppendLine(" H.HTU_NO >= '" & Com06.Com06_ForSql(.HtuNoFr, False) & "' AND ")
             End If
             If Trim(.HtuNoTo) <> "" Then
-                strSQL.AppendLine(" H.HTU_NO <= '" & DateFormatter.Com06_ForSql(.HtuNoTo, False) & "' AND ")
+                strSQL.AppendLine(" H.HTU_NO <= '" & Com06.Com06_ForSql(.HtuNoTo, False) & "' AND ")
             End If
             If .JigyouCd <> "" Then
-                strSQL.AppendLine(" H.JIGYOU_CD = '" & DateFormatter.Com06_ForSql(.JigyouCd, False) & "' AND ")
+                strSQL.AppendLine(" H.JIGYOU_CD = '" & Com06.Com06_ForSql(.JigyouCd, False) & "' AND ")
             End If
             If .BukaCd <> "" Then
-                strSQL.AppendLine(" H.BUKA_CD = '" & DateFormatter.Com06_ForSql(.BukaCd, False) & "' AND ")
+                strSQL.AppendLine(" H.BUKA_CD = '" & Com06.Com06_ForSql(.BukaCd, False) & "' AND ")
             End If
             If .TanCd <> "" Then
-                strSQL.AppendLine(" H.TAN_CD = '" & DateFormatter.Com06_ForSql(.TanCd, False) & "' AND ")
+                strSQL.AppendLine(" H.TAN_CD = '" & Com06.Com06_ForSql(.TanCd, False) & "' AND ")
             End If
             If .SirskCd <> "" Then
-                strSQL.AppendLine(" H.SIRSK_CD = '" & DateFormatter.Com06_ForSql(.SirskCd, False) & "' AND ")
+                strSQL.AppendLine(" H.SIRSK_CD = '" & Com06.Com06_ForSql(.SirskCd, False) & "' AND ")
             End If
             If .ChokusoCd <> "" Then
-                strSQL.AppendLine(" H.CHOKUSO_CD = '" & DateFormatter.Com06_ForSql(.ChokusoCd, False) & "' AND ")
+                strSQL.AppendLine(" H.CHOKUSO_CD = '" & Com06.Com06_ForSql(.ChokusoCd, False) & "' AND ")
             End If
             If .ShipVia_Like <> "" Then
                 ' LOWER on both sides makes the match case-insensitive whatever the column
                 ' collation is, and the surrounding % turns it into a contains-match.
-                strSQL.AppendLine("(LOWER(H.SHIP_VIA) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.ShipVia_Like, False) & "%')) AND ")
+                strSQL.AppendLine("(LOWER(H.SHIP_VIA) LIKE LOWER( N'%" & Com06.Com06_ForSql(.ShipVia_Like, False) & "%')) AND ")
             End If
             If .TukaCd <> "" Then
-                strSQL.AppendLine("H.TUKA_CD = '" & DateFormatter.Com06_ForSql(.TukaCd, False) & "' AND ")
+                strSQL.AppendLine("H.TUKA_CD = '" & Com06.Com06_ForSql(.TukaCd, False) & "' AND ")
             End If
             If .RateFr <> "" Then
                 ' SqlNumberLiteral throws on text that is not a number, and the exception
@@ -77,21 +77,21 @@ Partial Module CellDefinitions
                 strSQL.AppendLine("H.RATE <= " & SqlNumberLiteral(.RateTo) & " AND ")
             End If
             If .Gotantou_Like <> "" Then
-                strSQL.AppendLine(" LOWER(H.GOTANTOU) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Gotantou_Like, False) & "%') AND ")
+                strSQL.AppendLine(" LOWER(H.GOTANTOU) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Gotantou_Like, False) & "%') AND ")
             End If
             If .TikuCd <> "" Then
-                strSQL.AppendLine(" H.TIKU_CD = '" & DateFormatter.Com06_ForSql(.TikuCd, False) & "' AND ")
+                strSQL.AppendLine(" H.TIKU_CD = '" & Com06.Com06_ForSql(.TikuCd, False) & "' AND ")
             End If
             If .Kenmei_Like <> "" Then
-                strSQL.AppendLine(" LOWER(H.KENMEI) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Kenmei_Like, False) & "%') AND ")
+                strSQL.AppendLine(" LOWER(H.KENMEI) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Kenmei_Like, False) & "%') AND ")
             End If
             If .Tekiyou_Like <> "" Then
                 ' The same term is tested against both description columns, so a hit in either
                 ' one is enough.
-                strSQL.AppendLine(" (LOWER(H.TEKI_NM1) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Tekiyou_Like, False) & "%') OR LOWER(H.TEKI_NM2) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Tekiyou_Like, False) & "%')) AND ")
+                strSQL.AppendLine(" (LOWER(H.TEKI_NM1) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Tekiyou_Like, False) & "%') OR LOWER(H.TEKI_NM2) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Tekiyou_Like, False) & "%')) AND ")
             End If
             If .Memo_Like <> "" Then
-                strSQL.AppendLine(" (LOWER(H.MEMO) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Memo_Like, False) & "%')) AND ")
+                strSQL.AppendLine(" (LOWER(H.MEMO) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Memo_Like, False) & "%')) AND ")
             End If
             If Not (.Torihiki_Kake = True And .Torihiki_Miha = True And .Torihiki_Gen = True And .Torihiki_Mae = True) Then
                 Dim strTmp As New Text.StringBuilder
@@ -124,27 +124,27 @@ Partial Module CellDefinitions
             End If
 
             If .InpmanCd <> "" Then
-                strSQL.AppendLine(" H.INPMAN = '" & DateFormatter.Com06_ForSql(.InpmanCd, False) & "' AND ")
+                strSQL.AppendLine(" H.INPMAN = '" & Com06.Com06_ForSql(.InpmanCd, False) & "' AND ")
             End If
             If .ChgYmdFr <> "" Then
                 ' CHG_YMD holds a time as well as a date, so the From bound starts at
                 ' 00:00:00. The To bound at 23:59:59 keeps the whole end day inside the range.
-                strSQL.AppendLine(" H.CHG_YMD >= '" & DateFormatter.Com06_ForSql(DateFormatter.Com06_DayFmt(.ChgYmdFr), False) & " 00:00:00' AND ")
+                strSQL.AppendLine(" H.CHG_YMD >= '" & Com06.Com06_ForSql(Com06.Com06_DayFmt(.ChgYmdFr), False) & " 00:00:00' AND ")
             End If
             If .ChgYmdTo <> "" Then
-                strSQL.AppendLine(" H.CHG_YMD <= '" & DateFormatter.Com06_ForSql(DateFormatter.Com06_DayFmt(.ChgYmdTo), False) & " 23:59:59' AND ")
+                strSQL.AppendLine(" H.CHG_YMD <= '" & Com06.Com06_ForSql(Com06.Com06_DayFmt(.ChgYmdTo), False) & " 23:59:59' AND ")
             End If
             If .DenkuCd <> "" Then
-                strSQL.AppendLine(" B.DENKU_CD = '" & DateFormatter.Com06_ForSql(.DenkuCd, False) & "' AND ")
+                strSQL.AppendLine(" B.DENKU_CD = '" & Com06.Com06_ForSql(.DenkuCd, False) & "' AND ")
             End If
             If .SoukoCd <> "" Then
-                strSQL.AppendLine(" B.SOUKO_CD = '" & DateFormatter.Com06_ForSql(.SoukoCd, False) & "' AND ")
+                strSQL.AppendLine(" B.SOUKO_CD = '" & Com06.Com06_ForSql(.SoukoCd, False) & "' AND ")
             End If
             If Trim(.JyuNoFr) <> "" Then
-                strSQL.AppendLine(" B.JYU_NO >= '" & DateFormatter.Com06_ForSql(.JyuNoFr, False) & "' AND ")
+                strSQL.AppendLine(" B.JYU_NO >= '" & Com06.Com06_ForSql(.JyuNoFr, False) & "' AND ")
             End If
             If Trim(.JyuNoTo) <> "" Then
-                strSQL.AppendLine(" B.JYU_NO <= '" & DateFormatter.Com06_ForSql(.JyuNoTo, False) & "' AND ")
+                strSQL.AppendLine(" B.JYU_NO <= '" & Com06.Com06_ForSql(.JyuNoTo, False) & "' AND ")
             End If
             '20190402加筆--------------------------------start
             If Trim(.PrdNoFr) <> "" Then
@@ -158,16 +158,16 @@ Partial Module CellDefinitions
             '20190402加筆--------------------------------end
 
             If .HinCdFr <> "" Then
-                strSQL.AppendLine(" B.HIN_CD >= '" & DateFormatter.Com06_ForSql(.HinCdFr, False) & "' AND ")
+                strSQL.AppendLine(" B.HIN_CD >= '" & Com06.Com06_ForSql(.HinCdFr, False) & "' AND ")
             End If
             If .HinCdTo <> "" Then
-                strSQL.AppendLine(" B.HIN_CD <= '" & DateFormatter.Com06_ForSql(.HinCdTo, False) & "' AND ")
+                strSQL.AppendLine(" B.HIN_CD <= '" & Com06.Com06_ForSql(.HinCdTo, False) & "' AND ")
             End If
             If .Hinmei_Like <> "" Then
-                strSQL.AppendLine(" (LOWER(B.HIN_NM1) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Hinmei_Like, False) & "%')) AND ")
+                strSQL.AppendLine(" (LOWER(B.HIN_NM1) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Hinmei_Like, False) & "%')) AND ")
             End If
             If .HinNm2_Like <> "" Then
-                strSQL.AppendLine(" (LOWER(B.KIKAKU) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.HinNm2_Like, False) & "%')) AND ")
+                strSQL.AppendLine(" (LOWER(B.KIKAKU) LIKE LOWER( N'%" & Com06.Com06_ForSql(.HinNm2_Like, False) & "%')) AND ")
             End If
             If .IriSurFr <> "" Then
                 strSQL.AppendLine("B.IRI_SUR >= " & SqlNumberLiteral(.IriSurFr) & " AND ")
@@ -182,10 +182,10 @@ Partial Module CellDefinitions
                 strSQL.AppendLine("B.CASE_SUR <= " & SqlNumberLiteral(.CaseSurTo) & " AND ")
             End If
             If .HinSyuCd <> "" Then
-                strSQL.AppendLine("B.HIN_SYU_CD = '" & DateFormatter.Com06_ForSql(.HinSyuCd, False) & "' AND ")
+                strSQL.AppendLine("B.HIN_SYU_CD = '" & Com06.Com06_ForSql(.HinSyuCd, False) & "' AND ")
             End If
             If .KazeiCd <> "" Then
-                strSQL.AppendLine("B.KAZEI_CD = '" & DateFormatter.Com06_ForSql(.KazeiCd, False) & "' AND ")
+                strSQL.AppendLine("B.KAZEI_CD = '" & Com06.Com06_ForSql(.KazeiCd, False) & "' AND ")
             End If
             If .SurFr <> "" Then
                 strSQL.AppendLine(" B.SUR >= " & SqlNumberLiteral(.SurFr) & " AND ")
@@ -227,8 +227,8 @@ Partial Module CellDefinitions
 
             If .Bikou_Like <> "" Then
                 ' These two appends build one parenthesised OR, so they must stay together.
-                strSQL.AppendLine(" (LOWER(B.BIKOU) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Bikou_Like, False) & "%') OR ")
-                strSQL.AppendLine("  LOWER(B.BIKOU2) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(.Bikou_Like, False) & "%')) AND ")
+                strSQL.AppendLine(" (LOWER(B.BIKOU) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Bikou_Like, False) & "%') OR ")
+                strSQL.AppendLine("  LOWER(B.BIKOU2) LIKE LOWER( N'%" & Com06.Com06_ForSql(.Bikou_Like, False) & "%')) AND ")
             End If
             If .Mark <> "" Then
                 strSQL.AppendLine(" B.CHECK_MK = " & SqlNumberLiteral(.Mark) & " AND ")
@@ -236,34 +236,34 @@ Partial Module CellDefinitions
 
             '仕入先
             If .SirskKbn1 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_KBN1 = '" & DateFormatter.Com06_ForSql(.SirskKbn1, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_KBN1 = '" & Com06.Com06_ForSql(.SirskKbn1, False) & "' AND ")
             End If
             If .SirskKbn2 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_KBN2 = '" & DateFormatter.Com06_ForSql(.SirskKbn2, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_KBN2 = '" & Com06.Com06_ForSql(.SirskKbn2, False) & "' AND ")
             End If
             If .SirskKbn3 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_KBN3 = '" & DateFormatter.Com06_ForSql(.SirskKbn3, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_KBN3 = '" & Com06.Com06_ForSql(.SirskKbn3, False) & "' AND ")
             End If
             If .SirskKbn4 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_KBN4 = '" & DateFormatter.Com06_ForSql(.SirskKbn4, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_KBN4 = '" & Com06.Com06_ForSql(.SirskKbn4, False) & "' AND ")
             End If
             If .SirskKbn5 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_KBN5 = '" & DateFormatter.Com06_ForSql(.SirskKbn5, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_KBN5 = '" & Com06.Com06_ForSql(.SirskKbn5, False) & "' AND ")
             End If
             If .SirskBnrCd1 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_BNR_CD1 = '" & DateFormatter.Com06_ForSql(.SirskBnrCd1, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_BNR_CD1 = '" & Com06.Com06_ForSql(.SirskBnrCd1, False) & "' AND ")
             End If
             If .SirskBnrCd2 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_BNR_CD2 = '" & DateFormatter.Com06_ForSql(.SirskBnrCd2, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_BNR_CD2 = '" & Com06.Com06_ForSql(.SirskBnrCd2, False) & "' AND ")
             End If
             If .SirskBnrCd3 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_BNR_CD3 = '" & DateFormatter.Com06_ForSql(.SirskBnrCd3, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_BNR_CD3 = '" & Com06.Com06_ForSql(.SirskBnrCd3, False) & "' AND ")
             End If
             If .SirskBnrCd4 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_BNR_CD4 = '" & DateFormatter.Com06_ForSql(.SirskBnrCd4, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_BNR_CD4 = '" & Com06.Com06_ForSql(.SirskBnrCd4, False) & "' AND ")
             End If
             If .SirskBnrCd5 <> "" Then
-                strSQL.AppendLine(" SK.SIRSK_BNR_CD5 = '" & DateFormatter.Com06_ForSql(.SirskBnrCd5, False) & "' AND ")
+                strSQL.AppendLine(" SK.SIRSK_BNR_CD5 = '" & Com06.Com06_ForSql(.SirskBnrCd5, False) & "' AND ")
             End If
             If .SirskSime <> "" Then
                 ' "0" and "00" are both turned into '0' so either entry matches the stored
@@ -271,21 +271,21 @@ Partial Module CellDefinitions
                 If .SirskSime = "0" Or .SirskSime = "00" Then
                     strSQL.AppendLine(" SK.SIME_YMD1 = '0' AND ")
                 Else
-                    strSQL.AppendLine("SK.SIME_YMD1 = '" & DateFormatter.Com06_ForSql(.SirskSime, False) & "' AND ")
+                    strSQL.AppendLine("SK.SIME_YMD1 = '" & Com06.Com06_ForSql(.SirskSime, False) & "' AND ")
                 End If
             End If
             '20191204加筆--------------------------------start 
             If .SirJigyouCd <> "" Then
-                strSQL.AppendLine(" SK.JIGYOU_CD = '" & DateFormatter.Com06_ForSql(.SirJigyouCd, False) & "' AND ")
+                strSQL.AppendLine(" SK.JIGYOU_CD = '" & Com06.Com06_ForSql(.SirJigyouCd, False) & "' AND ")
             End If
             If .SirBukaCd <> "" Then
                 ' This filters on the department of the supplier's staff member (SirTN, joined
                 ' through SK.EIG_TNT_CD), not on the order's own department. SirTN is a LEFT
                 ' JOIN, so this WHERE test drops rows that have no matching staff record.
-                strSQL.AppendLine(" SirTN.BUKA_CD = '" & DateFormatter.Com06_ForSql(.SirBukaCd, False) & "' AND ")
+                strSQL.AppendLine(" SirTN.BUKA_CD = '" & Com06.Com06_ForSql(.SirBukaCd, False) & "' AND ")
             End If
             If .SirTanCd <> "" Then
-                strSQL.AppendLine(" SK.EIG_TNT_CD = '" & DateFormatter.Com06_ForSql(.SirTanCd, False) & "' AND ")
+                strSQL.AppendLine(" SK.EIG_TNT_CD = '" & Com06.Com06_ForSql(.SirTanCd, False) & "' AND ")
             End If
             '20191204加筆--------------------------------end
 
@@ -303,38 +303,38 @@ Partial Module CellDefinitions
             If .HinKbn1 <> "" Then
                 ' HN is left-joined, so any HN condition here also drops lines whose product
                 ' is not in M52_HIN.
-                strSQL.AppendLine(" HN.HIN_KBN1 = '" & DateFormatter.Com06_ForSql(.HinKbn1, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_KBN1 = '" & Com06.Com06_ForSql(.HinKbn1, False) & "' AND ")
             End If
             If .HinKbn2 <> "" Then
-                strSQL.AppendLine(" HN.HIN_KBN2 = '" & DateFormatter.Com06_ForSql(.HinKbn2, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_KBN2 = '" & Com06.Com06_ForSql(.HinKbn2, False) & "' AND ")
             End If
             If .HinKbn3 <> "" Then
-                strSQL.AppendLine(" HN.HIN_KBN3 = '" & DateFormatter.Com06_ForSql(.HinKbn3, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_KBN3 = '" & Com06.Com06_ForSql(.HinKbn3, False) & "' AND ")
             End If
             If .HinKbn4 <> "" Then
-                strSQL.AppendLine(" HN.HIN_KBN4 = '" & DateFormatter.Com06_ForSql(.HinKbn4, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_KBN4 = '" & Com06.Com06_ForSql(.HinKbn4, False) & "' AND ")
             End If
             If .HinKbn5 <> "" Then
-                strSQL.AppendLine(" HN.HIN_KBN5 = '" & DateFormatter.Com06_ForSql(.HinKbn5, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_KBN5 = '" & Com06.Com06_ForSql(.HinKbn5, False) & "' AND ")
             End If
             If .HinBnrCd1 <> "" Then
-                strSQL.AppendLine(" HN.HIN_BNR_CD1 = '" & DateFormatter.Com06_ForSql(.HinBnrCd1, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_BNR_CD1 = '" & Com06.Com06_ForSql(.HinBnrCd1, False) & "' AND ")
             End If
             If .HinBnrCd2 <> "" Then
-                strSQL.AppendLine(" HN.HIN_BNR_CD2 = '" & DateFormatter.Com06_ForSql(.HinBnrCd2, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_BNR_CD2 = '" & Com06.Com06_ForSql(.HinBnrCd2, False) & "' AND ")
             End If
             If .HinBnrCd3 <> "" Then
-                strSQL.AppendLine(" HN.HIN_BNR_CD3 = '" & DateFormatter.Com06_ForSql(.HinBnrCd3, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_BNR_CD3 = '" & Com06.Com06_ForSql(.HinBnrCd3, False) & "' AND ")
             End If
             If .HinBnrCd4 <> "" Then
-                strSQL.AppendLine(" HN.HIN_BNR_CD4 = '" & DateFormatter.Com06_ForSql(.HinBnrCd4, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_BNR_CD4 = '" & Com06.Com06_ForSql(.HinBnrCd4, False) & "' AND ")
             End If
 
             If .HinBnrCd5 <> "" Then
-                strSQL.AppendLine(" HN.HIN_BNR_CD5 = '" & DateFormatter.Com06_ForSql(.HinBnrCd5, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_BNR_CD5 = '" & Com06.Com06_ForSql(.HinBnrCd5, False) & "' AND ")
             End If
             If .HinBnrCd6 <> "" Then
-                strSQL.AppendLine(" HN.HIN_BNR_CD6 = '" & DateFormatter.Com06_ForSql(.HinBnrCd6, False) & "' AND ")
+                strSQL.AppendLine(" HN.HIN_BNR_CD6 = '" & Com06.Com06_ForSql(.HinBnrCd6, False) & "' AND ")
             End If
 
             If Not .ZeiKomi Then

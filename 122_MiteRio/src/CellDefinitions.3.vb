@@ -324,7 +324,7 @@ Exit_Function:
                             If drSet("KEY" & j & "_CD").ToString.Trim = "" Then
                                 drSet("KEY" & j & "_CD") = " "
                             Else
-                                drSet("KEY" & j & "_CD") = DateFormatter.Com06_DayFmt(DateFormatter.Com06_99toDD(drSet("KEY" & j & "_CD").ToString))
+                                drSet("KEY" & j & "_CD") = Com06.Com06_DayFmt(Com06.Com06_99toDD(drSet("KEY" & j & "_CD").ToString))
                             End If
                         Case Else
                     End Select

@@ -182,7 +182,7 @@ Partial Module CellDefinitions
             Case "型番・規格"
                 ' The header text comes from AppCommon.gstrKIKAKU_TITLE, so the visible title
                 ' can differ from the key 型番・規格.
-                oCellDef.JpnNm = AppCommon.gstrKIKAKU_TITLE
+                oCellDef.JpnNm = FK01.gstrKIKAKU_TITLE
                 oCellDef.fieldNm = "KIKAKU"
                 oCellDef.fieldSQL = "B.KIKAKU"
                 oCellDef.cellWidth = 84
@@ -308,32 +308,32 @@ Partial Module CellDefinitions
             Case "商品分類１"
                 ' The six product category headers come from AppCommon.gstrHIN_BNR1 to
                 ' gstrHIN_BNR6. Their keys stay 商品分類１ to ６.
-                oCellDef.JpnNm = AppCommon.gstrHIN_BNR1
+                oCellDef.JpnNm = FK01.gstrHIN_BNR1
                 oCellDef.fieldNm = "HIN_BNR_NM1"
                 oCellDef.fieldSQL = "ISNULL(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1"
                 oCellDef.cellWidth = 100
             Case "商品分類２"
-                oCellDef.JpnNm = AppCommon.gstrHIN_BNR2
+                oCellDef.JpnNm = FK01.gstrHIN_BNR2
                 oCellDef.fieldNm = "HIN_BNR_NM2"
                 oCellDef.fieldSQL = "ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2"
                 oCellDef.cellWidth = 100
             Case "商品分類３"
-                oCellDef.JpnNm = AppCommon.gstrHIN_BNR3
+                oCellDef.JpnNm = FK01.gstrHIN_BNR3
                 oCellDef.fieldNm = "HIN_BNR_NM3"
                 oCellDef.fieldSQL = "ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3"
                 oCellDef.cellWidth = 100
             Case "商品分類４"
-                oCellDef.JpnNm = AppCommon.gstrHIN_BNR4
+                oCellDef.JpnNm = FK01.gstrHIN_BNR4
                 oCellDef.fieldNm = "HIN_BNR_NM4"
                 oCellDef.fieldSQL = "ISNULL(HNB4.HIN_BNR_NM, '') AS HIN_BNR_NM4"
                 oCellDef.cellWidth = 100
             Case "商品分類５"
-                oCellDef.JpnNm = AppCommon.gstrHIN_BNR5
+                oCellDef.JpnNm = FK01.gstrHIN_BNR5
                 oCellDef.fieldNm = "HIN_BNR_NM5"
                 oCellDef.fieldSQL = "ISNULL(HNB5.HIN_BNR_NM, '') AS HIN_BNR_NM5"
                 oCellDef.cellWidth = 100
             Case "商品分類６"
-                oCellDef.JpnNm = AppCommon.gstrHIN_BNR6
+                oCellDef.JpnNm = FK01.gstrHIN_BNR6
                 oCellDef.fieldNm = "HIN_BNR_NM6"
                 oCellDef.fieldSQL = "ISNULL(HNB6.HIN_BNR_NM, '') AS HIN_BNR_NM6"
                 oCellDef.cellWidth = 100

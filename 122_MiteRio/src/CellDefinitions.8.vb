@@ -316,7 +316,7 @@ Module CellDefinitions
                     ' The section name uses the shared m_Joken.JokenNm, not this structure's own
                     ' JokenNm, so the widths read follow whichever condition m_Joken holds. The
                     ' entry key is the cell's column number, e.g. "2" for the third cell.
-                    Call Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, _
+                    Call Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, _
                       "発注明細表_" & m_Joken.JokenNm & "_幅", _
                       CStr(Hyoji_1.Count), _
                       wkNm)

@@ -74,7 +74,7 @@ Module MDL_LS01_Main
     Public m_ExcelTemplateNm As String
 
     '処理中表示フォーム
-    Public m_frmSyori As ProgressDialog = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 #End Region
 
 #Region "印刷オプション・デザインorLeadtools　出力"
@@ -115,16 +115,16 @@ Module MDL_LS01_Main
                 Application.EnableVisualStyles()
                 Application.SetCompatibleTextRenderingDefault(False)
 
-                AppCommon.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
 
                 '共通初期処理
-                If AppCommon.FK01_Initialize(True, wkErrMsg) <> 0 Then
+                If FK01.FK01_Initialize(True, wkErrMsg) <> 0 Then
                     ' Exit Sub still runs Finally, so an error message set by the initialisation
                     ' is shown, Finalize runs and the mutex is released.
                     Exit Sub
                 End If
 
-                AppCommon.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
 
                 Using frm As New PurchaseDetailForm()
                     ' A form whose constructor leaves DialogResult at Abort is disposed without
@@ -147,7 +147,7 @@ Module MDL_LS01_Main
             End If
 
             '共通終了処理
-            AppCommon.FK01_Finalize()
+            FK01.FK01_Finalize()
 
             If wkMutexOk Then
                 m_mutex.ReleaseMutex()
@@ -205,7 +205,7 @@ Module MDL_LS01_Main
         ''' The fields are only read from PI_Unyo. UNYO_VAL_New starts equal to UNYO_VAL here as in
         ''' SetItem.
         ''' </summary>
-        Public Sub CopyItem(ByRef PI_Unyo As AppCommon.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             TAN_CD = PI_Unyo.TAN_CD
             PGID = PI_Unyo.PGID
             KEY_NM = PI_Unyo.KEY_NM

@@ -126,8 +126,8 @@ Public Module ProductionLookup
 				Exit Try
 			End If
 			wDs = New DataSet
-			rc = AppCommon.gcnnMain.ExecuteAdapter(wSql, wDs, "")
-			If rc <> Com01Def.Com01Err.Succ Then
+			rc = FK01.gcnnMain.ExecuteAdapter(wSql, wDs, "")
+			If rc <> Com01Def.Com01Err.Ok Then
 				If rc = Com01Def.Com01Err.Inv Then
 					' An Inv result returns 15 with no message. Other database failures keep -255
 					' with a message.
@@ -218,7 +218,7 @@ Public Module ProductionLookup
 						' DISTINCT is needed because the body join yields one row per matching
 						' body line. A slip with several matching lines would otherwise appear
 						' several times.
-						.AppendLine("SELECT DISTINCT TOP " & CStr(AppCommon.gunyDEN_SEARCH_TOP) & "  ")
+						.AppendLine("SELECT DISTINCT TOP " & CStr(FK01.gunyDEN_SEARCH_TOP) & "  ")
 					Else
 						.AppendLine("SELECT DISTINCT  ")
 					End If
@@ -263,34 +263,34 @@ Public Module ProductionLookup
 							' MNT_YMD pairs each body with the header of the same version.
 							.AppendLine(" BD.MNT_YMD = HD.MNT_YMD AND ")
 						End If
-						.AppendLine("   BD.KAISYA_CD = '" & AppCommon.gstrKaiCd & "'")
+						.AppendLine("   BD.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
 					End If
 
 					' 明細部(D07_受注データ)
 					.AppendLine(" LEFT JOIN D07_JYU_BD AS D07 ON ")
 					.AppendLine("   D07.JDATA_NO  = HD.JDATA_NO  AND ")
 					.AppendLine("   D07.JMEI_SEQ = HD.JMEI_SEQ AND ")
-					.AppendLine("   D07.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+					.AppendLine("   D07.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 					' 品名マスター（M52_品名)
 					.AppendLine(" LEFT JOIN M52_HIN AS M52_H ON ")
 					.AppendLine("   M52_H.HIN_CD = HD.KANSEIHIN_CD AND ")
-					.AppendLine("   M52_H.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+					.AppendLine("   M52_H.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 					' 担当者マスター（M29_担当者）:担当者
 					.AppendLine(" LEFT JOIN M29_TANTO AS TN1 ON ")
 					.AppendLine("   TN1.TAN_CD = HD.TAN_CD AND ")
-					.AppendLine("   TN1.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+					.AppendLine("   TN1.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 					' 事業所マスター（M20_事業所）:
 					.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
 					.AppendLine("   JG.JIGYOU_CD = HD.JIGYOU_CD AND ")
-					.AppendLine("   JG.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+					.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 					' 担当者マスター（M29_担当者）:入力者
 					.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ")
 					.AppendLine("   TN2.TAN_CD = HD.INPMAN AND ")
-					.AppendLine("   TN2.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+					.AppendLine("   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 					'Where部
 					.AppendLine("WHERE ")
@@ -333,7 +333,7 @@ Public Module ProductionLookup
 					End If
 					If m_JokenFk03Prd.LastChgYmd_from.Trim <> "" Then
 						' Only a lower bound is applied, starting at 00:00:00 of the given day.
-						.AppendLine(" HD.CHG_YMD >= '" & ToSqlStr(DateFormatter.Com06_DayFmt(m_JokenFk03Prd.LastChgYmd_from.Trim)) & " 00:00:00' AND ")
+						.AppendLine(" HD.CHG_YMD >= '" & ToSqlStr(Com06.Com06_DayFmt(m_JokenFk03Prd.LastChgYmd_from.Trim)) & " 00:00:00' AND ")
 					End If
 
 					If m_JokenFk03Prd.JIGYOU_CD.Trim <> "" Then
@@ -356,8 +356,8 @@ Public Module ProductionLookup
 						' name or the spec. Matching ignores case and accents.
 						For Each wKey In Trim(m_JokenFk03Prd.HIN_NM1_like.Replace(Chr(-32448), " "c)).Split(" "c)
 							If Trim(wKey) <> "" Then
-								.AppendLine(" ((LOWER(BD.HIN_NM1) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(Trim(wKey), False) & "%') COLLATE Japanese_CI_AI ) " &
-														" OR (LOWER(BD.KIKAKU) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(Trim(wKey), False) & "%') COLLATE Japanese_CI_AI )) AND ")
+								.AppendLine(" ((LOWER(BD.HIN_NM1) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(wKey), False) & "%') COLLATE Japanese_CI_AI ) " &
+														" OR (LOWER(BD.KIKAKU) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(wKey), False) & "%') COLLATE Japanese_CI_AI )) AND ")
 							End If
 						Next
 					End If
@@ -368,8 +368,8 @@ Public Module ProductionLookup
 						.AppendLine(" BD.LOT_RENBAN = " & ToSqlNum(m_JokenFk03Prd.LOT_RENBAN.Trim) & " AND ")
 					End If
 					If m_JokenFk03Prd.BIKOU_like.Trim <> "" Then
-						.AppendLine(" (LOWER(BD.BIKOU) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(Trim(m_JokenFk03Prd.BIKOU_like), False) & "%') OR " &
-																"LOWER(BD.BIKOU2) LIKE LOWER( N'%" & DateFormatter.Com06_ForSql(Trim(m_JokenFk03Prd.BIKOU_like), False) & "%')) AND ")
+						.AppendLine(" (LOWER(BD.BIKOU) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(m_JokenFk03Prd.BIKOU_like), False) & "%') OR " &
+																"LOWER(BD.BIKOU2) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(m_JokenFk03Prd.BIKOU_like), False) & "%')) AND ")
 					End If
 					If m_JokenFk03Prd.TOTAL_KIN_from.Trim <> "" Then
 						' Commas are removed first, so "1,500" becomes 1500. An unparsable value
@@ -396,7 +396,7 @@ Public Module ProductionLookup
 						.AppendLine(" HD.INPMAN = '" & ToSqlStr(m_JokenFk03Prd.INPMAN.Trim) & "' AND ")
 					End If
 
-					.AppendLine(" HD.KAISYA_CD = '" & AppCommon.gstrKaiCd & "' ")
+					.AppendLine(" HD.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
 					' SQL Server rejects ORDER BY in a derived table unless TOP is given. So each
 					' half is ordered only when it also has TOP, which makes each half keep its
@@ -444,7 +444,7 @@ Public Module ProductionLookup
 
 				WkSql.Length = 0
 				If m_JokenFk03Prd.topN Then
-					WkSql.AppendLine("SELECT TOP " & CStr(AppCommon.gunyDEN_SEARCH_TOP) & " ")
+					WkSql.AppendLine("SELECT TOP " & CStr(FK01.gunyDEN_SEARCH_TOP) & " ")
 				Else
 					WkSql.AppendLine("SELECT ")
 				End If
@@ -547,10 +547,10 @@ Public Module ProductionLookup
 		PO_Struct.JYU_NO = CStr(PI_dr("JYU_NO")).Trim()
 		PO_Struct.JMEI_SEQ = CInt(PI_dr("JMEI_SEQ"))
 		PO_Struct.KANSEIHIN_CD = CStr(PI_dr("KANSEIHIN_CD")).Trim()
-		PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), Definitions.genmLogKbn)
+		PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), FKDef.genmLogKbn)
 		PO_Struct.KANSEIHIN_NM1 = CStr(PI_dr("KANSEIHIN_NM1")).Trim()
 		PO_Struct.KANSEIHIN_KIKAKU = CStr(PI_dr("KANSEIHIN_KIKAKU")).Trim()
-		PO_Struct.KANSEIHIN_KNG_HSU_FL = CType(CType(PI_dr("KANSEIHIN_KNG_HSU_FL"), Int32), Definitions.genmKngHsuFl)
+		PO_Struct.KANSEIHIN_KNG_HSU_FL = CType(CType(PI_dr("KANSEIHIN_KNG_HSU_FL"), Int32), FKDef.genmKngHsuFl)
 		PO_Struct.TAN_RM = CStr(PI_dr("TAN_RM")).Trim()
 	End Sub
 
@@ -625,10 +625,10 @@ Public Module ProductionLookup
 		Public JDATA_NO As Int32
 		Public JMEI_SEQ As Int32
 		Public KANSEIHIN_CD As String
-		Public LOG_FL As Definitions.genmLogKbn
+		Public LOG_FL As FKDef.genmLogKbn
 		Public KANSEIHIN_NM1 As String
 		Public KANSEIHIN_KIKAKU As String
-		Public KANSEIHIN_KNG_HSU_FL As Definitions.genmKngHsuFl
+		Public KANSEIHIN_KNG_HSU_FL As FKDef.genmKngHsuFl
 		Public TAN_RM As String
 		Public Sub Initialize()
 			DEN_NO = 0
@@ -638,10 +638,10 @@ Public Module ProductionLookup
 			JYU_NO = ""
 			JMEI_SEQ = 0
 			KANSEIHIN_CD = ""
-			LOG_FL = CType(0, Definitions.genmLogKbn)
+			LOG_FL = CType(0, FKDef.genmLogKbn)
 			KANSEIHIN_NM1 = ""
 			KANSEIHIN_KIKAKU = ""
-			KANSEIHIN_KNG_HSU_FL = Definitions.genmKngHsuFl.Down
+			KANSEIHIN_KNG_HSU_FL = FKDef.genmKngHsuFl.Down
 			TAN_RM = ""
 		End Sub
 	End Structure

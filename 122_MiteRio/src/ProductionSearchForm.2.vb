@@ -118,9 +118,9 @@ Partial Public Class ProductionSearchForm
                         ' The cast throws unless column 7 (and column 8 below) already has a
                         ' CurrencyCellType. The Catch then turns that into the initialisation
                         ' error message.
-                        CType(.Columns(nFld).CellType, CurrencyCellType).DecimalPlaces = AppCommon.gKetaSUR_SYOSU_DISP
+                        CType(.Columns(nFld).CellType, CurrencyCellType).DecimalPlaces = FK01.gKetaSUR_SYOSU_DISP
                     ElseIf nFld = 8 Then
-                        CType(.Columns(nFld).CellType, CurrencyCellType).DecimalPlaces = AppCommon.gKetaJUR_SYOSU_DISP
+                        CType(.Columns(nFld).CellType, CurrencyCellType).DecimalPlaces = FK01.gKetaJUR_SYOSU_DISP
                     End If
                 Next
 
@@ -138,7 +138,7 @@ Partial Public Class ProductionSearchForm
             If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < C_NORMAL Then Exit Function
 
             '年・月のデフォルト値を計算（処理年月の前月の値）
-            m_sSearchYmd_1_Def = Format(CDate(AppCommon.gcnnMain.GetSvrTime(False)), "yyyy/MM") & "/01"
+            m_sSearchYmd_1_Def = Format(CDate(FK01.gcnnMain.GetSvrTime(False)), "yyyy/MM") & "/01"
             m_sSearchYmd_1_Def = Format(DateAdd("m", -1, CDate(m_sSearchYmd_1_Def)), "yyyyMMdd")
             m_sSearchYmd_2_Def = ""
 
@@ -223,7 +223,7 @@ Partial Public Class ProductionSearchForm
             ' A saved minimized state is not restored; the form goes to the top-right corner
             ' instead. In Normal state each saved bound is applied on its own, and a missing or
             ' non-numeric key leaves that bound unchanged.
-            If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then
                 nVal = CInt(sValue)
                 Select Case nVal
                     Case System.Windows.Forms.FormWindowState.Minimized
@@ -231,16 +231,16 @@ Partial Public Class ProductionSearchForm
                     Case System.Windows.Forms.FormWindowState.Maximized
                         Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                     Case Else
-                        If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Left = CInt(sValue)
-                        If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Top = CInt(sValue)
-                        If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Width = CInt(sValue)
-                        If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Height = CInt(sValue)
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Left = CInt(sValue)
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Top = CInt(sValue)
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Width = CInt(sValue)
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sValue) = C_NORMAL AndAlso IsNumeric(sValue) Then Me.Height = CInt(sValue)
                 End Select
             Else
                 Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
             End If
 
-            If AppCommon.gunyDENPYO_KENSAKU_INIT_ON = Definitions.genmKyokaKbn.Ari Then
+            If FK01.gunyDENPYO_KENSAKU_INIT_ON = FKDef.genmKyokaKbn.Ari Then
                 Call SearchData(False)
             End If
         Else
@@ -249,7 +249,7 @@ Partial Public Class ProductionSearchForm
             If m_sSql <> "" AndAlso m_ds IsNot Nothing Then
                 SearchData(True)
             Else
-                If AppCommon.gunyDENPYO_KENSAKU_INIT_ON = Definitions.genmKyokaKbn.Ari Then
+                If FK01.gunyDENPYO_KENSAKU_INIT_ON = FKDef.genmKyokaKbn.Ari Then
                     Call SearchData(False)
                 End If
             End If
@@ -383,11 +383,11 @@ Partial Public Class ProductionSearchForm
             ' nothing to the ini file.
             If m_sIniSectionNm <> "" Then 'Loadで処理が行われた
                 SaveColWidth()
-                Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", CStr(Me.WindowState))
-                Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", CStr(Me.Left))
-                Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", CStr(Me.Top))
-                Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", CStr(Me.Width))
-                Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", CStr(Me.Height))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", CStr(Me.WindowState))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", CStr(Me.Left))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", CStr(Me.Top))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", CStr(Me.Width))
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", CStr(Me.Height))
             End If
 
         Catch ex As Exception

@@ -191,7 +191,7 @@ Partial Public Class ProductionSearchForm
                     If .Visible Then
                         ' The INI key uses the enum member name, e.g. "ColWidth_" plus the name
                         ' for index 3. Renaming a member orphans its saved width.
-                        If Com05.Com05_IniGet(AppCommon.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, ProductionLookup.colIdx_FK03Prd).ToString, strColWidth) = 0 Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, ProductionLookup.colIdx_FK03Prd).ToString, strColWidth) = 0 Then
                             ' Non-numeric or sub-5 values keep the designer width. A numeric value
                             ' too large for Integer makes CInt throw and ends the loop through the
                             ' Catch.
@@ -226,7 +226,7 @@ Partial Public Class ProductionSearchForm
         For lngColIdx As Integer = 0 To 11
             ' All twelve widths are saved, hidden ones too. There is no Try, so an INI write
             ' failure goes to the caller.
-            Com05.Com05_IniSet(AppCommon.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, ProductionLookup.colIdx_FK03Prd).ToString,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, ProductionLookup.colIdx_FK03Prd).ToString,
                              CStr(spd1_Main.Columns(lngColIdx).Width))
         Next
 
@@ -304,10 +304,10 @@ Partial Public Class ProductionSearchForm
             '------------------------------------------------------------
             ' 事業
             '------------------------------------------------------------
-            If AppCommon.gunyKNSK_INIT_JIGYOU = Definitions.genmKnskInitJigyou.LoginJigyou Then
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 ' The login user's business is preselected only when configured so; otherwise
                 ' index 0, which adds no business condition.
-                FK04.FK04_GetComboSelectIndex(CObj(Me.cboJigyou), AppCommon.gstrInpJigyou, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(Me.cboJigyou), FK01.gstrInpJigyou, True, 0, 0)
             Else
                 Me.cboJigyou.SelectedIndex = 0
             End If
@@ -612,7 +612,7 @@ Partial Public Class ProductionSearchForm
                 '------------------------------------------------------------
                 ' 件数制限
                 '------------------------------------------------------------
-                If AppCommon.gunyDEN_SEARCH_TOP = 0 Then
+                If FK01.gunyDEN_SEARCH_TOP = 0 Then
                     .topN = False
                 Else
                     .topN = True
@@ -693,10 +693,10 @@ Partial Public Class ProductionSearchForm
                 End If
             End If
 
-            If AppCommon.gunyDEN_SEARCH_TOP = 0 Then
+            If FK01.gunyDEN_SEARCH_TOP = 0 Then
                 Me.lblSrsrchTop.Text = ""
             Else
-                Me.lblSrsrchTop.Text = "上位" & AppCommon.gunyDEN_SEARCH_TOP.ToString("#,##0") & "件まで表示"
+                Me.lblSrsrchTop.Text = "上位" & FK01.gunyDEN_SEARCH_TOP.ToString("#,##0") & "件まで表示"
             End If
 
             '------------------------------------------------------------
@@ -937,15 +937,15 @@ Partial Public Class ProductionSearchForm
             '------------------------------------------------------------
             ' 引数文字列作成
             '------------------------------------------------------------
-            Call Com05.Com05_PathBuild(AppCommon.gstrExeDirNm, C_PRDDSP_EXENAME, strPgPath)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_PRDDSP_EXENAME, strPgPath)
 
             ' Six space-separated arguments: company, input user, terminal, terminal name, 0, slip
             ' number. A value containing a space splits into extra arguments and shifts the rest.
             strArg =
-                AppCommon.gstrKaiCd + " " +
-                AppCommon.gstrInpMan + " " +
-                AppCommon.gstrTanmatu + " " +
-                AppCommon.gstrTanmatuName + " " +
+                FK01.gstrKaiCd + " " +
+                FK01.gstrInpMan + " " +
+                FK01.gstrTanmatu + " " +
+                FK01.gstrTanmatuName + " " +
                 CStr(0) + " " +
                 strDataNo
 
@@ -962,14 +962,14 @@ Partial Public Class ProductionSearchForm
             '-----------------------------------------
             '自画面以外をアクティブにする
             '-----------------------------------------
-            If AppCommon.FK01_FncToTopGamen(Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_FncToTopGamen(Me.Handle, strErrMsg) < 0 Then
                 Exit Sub
             End If
 
             '-------------------------------------------------------------------
             '他PCの起動状況チェック
             '-------------------------------------------------------------------
-            nRet = AppCommon.FK01_FncEntry_PGID(C_PRDDSP_PGID, strKidoPgId, strKidoPgNm, strErrMsg, False)
+            nRet = FK01.FK01_FncEntry_PGID(C_PRDDSP_PGID, strKidoPgId, strKidoPgNm, strErrMsg, False)
 
             If nRet <> 0 Then
                 If nRet > 0 Then
@@ -1009,7 +1009,7 @@ Partial Public Class ProductionSearchForm
                 '------------------------------------------------------------
                 ' 自画面以外をアクティブにする
                 '------------------------------------------------------------
-                AppCommon.FK01_FncToTopGamen(Me.Handle, "")
+                FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                 Me.Enabled = True
 
@@ -1023,7 +1023,7 @@ Partial Public Class ProductionSearchForm
                     '------------------------------------------------------------
                     ' 起動管理クリア
                     '------------------------------------------------------------
-                    nRet = AppCommon.FK01_FncClear_PGID(Me.C_PRDDSP_PGID, strErrMsg)
+                    nRet = FK01.FK01_FncClear_PGID(Me.C_PRDDSP_PGID, strErrMsg)
                     If nRet <> 0 Then
                         MessageBox.Show(strErrMsg, Me.C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
@@ -1046,7 +1046,7 @@ Partial Public Class ProductionSearchForm
             ' success. Inv is passed through without a message; only other codes set one.
             e.Result = Com01Def.Com01Err.Err
             Me.m_sBgErrMsg = ""
-            Select Case AppCommon.gcnnMain.ExecuteAdapter(Me.m_sSql, Me.m_ds, "")
+            Select Case FK01.gcnnMain.ExecuteAdapter(Me.m_sSql, Me.m_ds, "")
                 Case Com01Def.Com01Err.Ok
                     e.Result = Com01Def.Com01Err.Ok
 

@@ -72,7 +72,7 @@ Partial Public Class ProductionSearchForm
     Private Const C_DISPCOL_WIDTH_MIN As Integer = 5
     '生産伝票入力を呼び出すための定数類
     Private Const C_PRDDSP_PGID As String = "D61S"
-    Private Const C_PRDDSP_EXENAME As String = "SeldaFen_D61S.exe"
+    Private Const C_PRDDSP_EXENAME As String = "FkHb_D61S.exe"
 
     Private m_InitialCond As ProductionLookup.gtypFK03PrdInitialCond
 

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Function Export_ExcelDirect(ByRef PI_ds As DataSet,
                                         ByRef PI_FileNm As String,
@@ -88,10 +88,10 @@ Partial Public Class PurchaseDetailForm
                                     Select Case .XlsDataType
                                         Case enmExpExcelFormat.xlYYYYMMDD,
                                                enmExpExcelFormat.xlYYMMDD
-                                            xlSheet.Cells(xlCounter, FldNo + 1).Value = DateFormatter.Com06_DayFmt(strWrite)
+                                            xlSheet.Cells(xlCounter, FldNo + 1).Value = Com06.Com06_DayFmt(strWrite)
 
                                         Case enmExpExcelFormat.xl99ToDD
-                                            xlSheet.Cells(xlCounter, FldNo + 1).Value = DateFormatter.Com06_DayFmt(DateFormatter.Com06_99toDD(strWrite))
+                                            xlSheet.Cells(xlCounter, FldNo + 1).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(strWrite))
 
                                         Case Else
                                             xlSheet.Cells(xlCounter, FldNo + 1).Value = strWrite

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "  定数定義         "
 
@@ -79,7 +79,7 @@ Partial Public Class PurchaseDetailForm
             End If
 
             'Excelテンプレート名
-            MDL_LS01_Main.m_ExcelTemplateNm = "SeldaFen_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
+            MDL_LS01_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
 
             ' Docking follows reverse z-order. pnlTitle is sent back last, so it docks first, then
             ' pnlFoot, and pnl1 fills what remains.

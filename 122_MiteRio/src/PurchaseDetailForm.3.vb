@@ -8,7 +8,7 @@ Imports MiteRio.SpdComm
 Imports MiteRio.CellDefinitions
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Constituent element definition
 
@@ -147,7 +147,7 @@ Partial Public Class PurchaseDetailForm
                              "仕入先コード: " & txtSirskCd.Text)
 
             '画面遷移時に進捗状況表示
-            m_frmSyori = New ProgressDialog(Me, True, New String() {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
             spdMain.Visible = False
             spdMain.ActiveSheet.RowCount = 0

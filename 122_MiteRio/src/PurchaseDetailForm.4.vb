@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '-----------------------------------------------------------------------
     '　機能：帳票用セル定義書構造体
@@ -80,7 +80,7 @@ Partial Public Class PurchaseDetailForm
 
                     Select Case cel.format
                         Case enmOutFormat.day
-                            m_shtHyo.Cells(rowNum, colNum).Text = DateFormatter.Com06_DayFmt(DateFormatter.Com06_99toDD(PI_row(cel.fieldNm)))
+                            m_shtHyo.Cells(rowNum, colNum).Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(PI_row(cel.fieldNm)))
                         Case Else
                             m_shtHyo.Cells(rowNum, colNum).Value = PI_row(cel.fieldNm)
                     End Select

@@ -11,7 +11,7 @@ Imports MiteRio.AppCommon
 ''' <remarks></remarks>
 Partial Public Class PurchaseDetailForm
 
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '改シートブレイク時用
 
@@ -290,7 +290,7 @@ PROC_EXIT:
             'ボタンの設定
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
 
-            m_frmSyori = New ProgressDialog(Me, True, "データ取得中", "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ出力中")
 
             m_frmSyori.SetBarValue(1, 0, 0)
 
@@ -444,7 +444,7 @@ PROC_EXIT:
             'このアプリケーションで使用するプレビュー画面
             Dim frmPrvw As FRM_COM01_Preview = _
                     New FRM_COM01_Preview("発注明細表", _
-                                          AppCommon.gstrMyTmpDirNm & "\" & "発注明細表", _
+                                          FK01.gstrMyTmpDirNm & "\" & "発注明細表", _
                                           strDefaultPrinter)
 
             ' The document name must match the name given to Report.Start in PrintDataHyo.
@@ -606,7 +606,7 @@ PROC_EXIT:
                 m_prtJoken.Append(m_Joken.Key(3) & "順 ")
             End If
 
-            m_frmSyori = New ProgressDialog(Me, True, "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' SyukeiGokei selects the totals-only report instead of the row list.

@@ -1,5 +1,5 @@
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' EXCEL行出力 - 合計行
@@ -49,7 +49,7 @@ Partial Public Class PurchaseDetailForm
                 .Cell("**並べ替え３コード", 0, e).Value = CStr(PI_row("KEY3_CD"))
                 .Cell("**並べ替え３名称", 0, e).Value = CStr(PI_row("KEY3_NM"))
 
-                .Cell("**数量", 0, e).Attr.Format = AppCommon.gstrFmtSurSyosuDisp
+                .Cell("**数量", 0, e).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**数量", 0, e).Value = PI_row("SUR")
                 .Cell("**金額", 0, e).Attr.Format = "#,##0"
                 .Cell("**金額", 0, e).Value = PI_row("TARGET_KIN")

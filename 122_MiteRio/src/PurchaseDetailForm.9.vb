@@ -4,7 +4,7 @@ Option Explicit On
 Imports VB = Microsoft.VisualBasic
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     '==============================================================================
     '　機能：ピボット用のエクセル出力データを設定する
     '　入力：
@@ -147,7 +147,7 @@ Partial Public Class PurchaseDetailForm
         ' This flag is the foreign-currency setting. The same flag gates the foreign unit
         ' price and amount further down and the domestic/overseas column near the end. All
         ' five columns appear or vanish together.
-        If AppCommon.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             '*****　外貨入力機能使用時表示項目　*****
             '通貨
             uTypColData = New ExportDefinitions.gtypExpCol
@@ -228,7 +228,7 @@ Partial Public Class PurchaseDetailForm
 
         ' The warehouse column is added only when warehouse use is on. The warehouse kind near
         ' the end is gated by the same flag.
-        If AppCommon.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             '倉庫
             uTypColData = New ExportDefinitions.gtypExpCol
             uTypColData.JpnColNm = "倉庫コード・倉庫略名"
@@ -250,7 +250,7 @@ Partial Public Class PurchaseDetailForm
         uTypColData = New ExportDefinitions.gtypExpCol
         ' The header text is the configured title, so it changes with settings, while
         ' SaveColNm stays KIKAKU.
-        uTypColData.JpnColNm = AppCommon.gstrKIKAKU_TITLE
+        uTypColData.JpnColNm = FK01.gstrKIKAKU_TITLE
         uTypColData.SqlColNm = "B.KIKAKU "
         uTypColData.SaveColNm = "KIKAKU"
         uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
@@ -307,7 +307,7 @@ Partial Public Class PurchaseDetailForm
 
         ' Pieces per case and case count are added only when case quantities are in use. Both
         ' are whole numbers: #,##0 with 0 digits.
-        If AppCommon.gunyUSE_IRISU_CASE = Definitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
             '入数
             uTypColData = New ExportDefinitions.gtypExpCol
             uTypColData.JpnColNm = "入数"
@@ -337,8 +337,8 @@ Partial Public Class PurchaseDetailForm
         uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlGeneral
         ' Format and decimal digits come from the application's quantity settings. The same
         ' pair is reused for ZAN_SUR so both quantity columns match.
-        uTypColData.FormatStr = AppCommon.gstrFmtSurSyosuDisp
-        uTypColData.SyosuKeta = AppCommon.gKetaSUR_SYOSU_DISP
+        uTypColData.FormatStr = FK01.gstrFmtSurSyosuDisp
+        uTypColData.SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
 
         '重量
@@ -348,8 +348,8 @@ Partial Public Class PurchaseDetailForm
         uTypColData.SaveColNm = "JUR"
         uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlGeneral
         ' Weight has its own format and digit settings, separate from quantity.
-        uTypColData.FormatStr = AppCommon.gstrFmtJurSyosuDisp
-        uTypColData.SyosuKeta = AppCommon.gKetaJUR_SYOSU_DISP
+        uTypColData.FormatStr = FK01.gstrFmtJurSyosuDisp
+        uTypColData.SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
         ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
 
         '発注残数
@@ -362,8 +362,8 @@ Partial Public Class PurchaseDetailForm
         uTypColData.SqlColNm = "(B.SUR - ISNULL(NYUUKA.SIR_SUR,0)) AS ZAN_SUR "
         uTypColData.SaveColNm = "ZAN_SUR"
         uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlGeneral
-        uTypColData.FormatStr = AppCommon.gstrFmtSurSyosuDisp
-        uTypColData.SyosuKeta = AppCommon.gKetaSUR_SYOSU_DISP
+        uTypColData.FormatStr = FK01.gstrFmtSurSyosuDisp
+        uTypColData.SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
 
         '単位
@@ -382,8 +382,8 @@ Partial Public Class PurchaseDetailForm
         uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlGeneral
         ' Unit price takes its format and digits from the unit-price settings, not from the
         ' quantity ones.
-        uTypColData.FormatStr = AppCommon.gstrFmtTankaSyosuDisp
-        uTypColData.SyosuKeta = AppCommon.gKetaTANKA_SYOSU_DISP
+        uTypColData.FormatStr = FK01.gstrFmtTankaSyosuDisp
+        uTypColData.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
         ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
 
         '金額
@@ -435,7 +435,7 @@ Partial Public Class PurchaseDetailForm
         ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
 
         ' This uses the same foreign-currency flag as the currency and rate columns above.
-        If AppCommon.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             '*****　外貨入力機能使用時表示項目　*****
             '外貨単価
             uTypColData = New ExportDefinitions.gtypExpCol
@@ -524,44 +524,44 @@ Partial Public Class PurchaseDetailForm
         Next i
 
         '仕入先区分1～5
-        If AppCommon.gstrSIRSK_KBN1 <> "" Then
+        If FK01.gstrSIRSK_KBN1 <> "" Then
             ' Each supplier class column is added only when its label is set. An empty label
             ' drops the column, and every later column moves up by one. The header is "仕入先区分."
             ' followed by the label.
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "仕入先区分." & AppCommon.gstrSIRSK_KBN1
+            uTypColData.JpnColNm = "仕入先区分." & FK01.gstrSIRSK_KBN1
             uTypColData.SqlColNm = "SK.SIRSK_KBN1 "
             uTypColData.SaveColNm = "SIRSK_KBN1"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrSIRSK_KBN2 <> "" Then
+        If FK01.gstrSIRSK_KBN2 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "仕入先区分." & AppCommon.gstrSIRSK_KBN2
+            uTypColData.JpnColNm = "仕入先区分." & FK01.gstrSIRSK_KBN2
             uTypColData.SqlColNm = "SK.SIRSK_KBN2 "
             uTypColData.SaveColNm = "SIRSK_KBN2"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrSIRSK_KBN3 <> "" Then
+        If FK01.gstrSIRSK_KBN3 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "仕入先区分." & AppCommon.gstrSIRSK_KBN3
+            uTypColData.JpnColNm = "仕入先区分." & FK01.gstrSIRSK_KBN3
             uTypColData.SqlColNm = "SK.SIRSK_KBN3 "
             uTypColData.SaveColNm = "SIRSK_KBN3"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrSIRSK_KBN4 <> "" Then
+        If FK01.gstrSIRSK_KBN4 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "仕入先区分." & AppCommon.gstrSIRSK_KBN4
+            uTypColData.JpnColNm = "仕入先区分." & FK01.gstrSIRSK_KBN4
             uTypColData.SqlColNm = "SK.SIRSK_KBN4 "
             uTypColData.SaveColNm = "SIRSK_KBN4"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrSIRSK_KBN5 <> "" Then
+        If FK01.gstrSIRSK_KBN5 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "仕入先区分." & AppCommon.gstrSIRSK_KBN5
+            uTypColData.JpnColNm = "仕入先区分." & FK01.gstrSIRSK_KBN5
             uTypColData.SqlColNm = "SK.SIRSK_KBN5 "
             uTypColData.SaveColNm = "SIRSK_KBN5"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
@@ -569,7 +569,7 @@ Partial Public Class PurchaseDetailForm
         End If
         ' This is the third block under the foreign-currency flag. It reads SK.GAIKOKU_FL from
         ' the supplier, not from the order.
-        If AppCommon.gunyGAIKOKU_RIYO = Definitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             uTypColData = New ExportDefinitions.gtypExpCol
             uTypColData.JpnColNm = "国内・海外"
             ' GAIKOKU_FL 1 is 海外. Any other value, NULL included, is 国内.
@@ -588,17 +588,17 @@ Partial Public Class PurchaseDetailForm
             uTypColData = New ExportDefinitions.gtypExpCol
             Select Case x
                 Case 1
-                    uTypColData.JpnColNm = AppCommon.gstrHIN_BNR1 & "ｺｰﾄﾞ・" & AppCommon.gstrHIN_BNR1 & "名"
+                    uTypColData.JpnColNm = FK01.gstrHIN_BNR1 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR1 & "名"
                 Case 2
-                    uTypColData.JpnColNm = AppCommon.gstrHIN_BNR2 & "ｺｰﾄﾞ・" & AppCommon.gstrHIN_BNR2 & "名"
+                    uTypColData.JpnColNm = FK01.gstrHIN_BNR2 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR2 & "名"
                 Case 3
-                    uTypColData.JpnColNm = AppCommon.gstrHIN_BNR3 & "ｺｰﾄﾞ・" & AppCommon.gstrHIN_BNR3 & "名"
+                    uTypColData.JpnColNm = FK01.gstrHIN_BNR3 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR3 & "名"
                 Case 4
-                    uTypColData.JpnColNm = AppCommon.gstrHIN_BNR4 & "ｺｰﾄﾞ・" & AppCommon.gstrHIN_BNR4 & "名"
+                    uTypColData.JpnColNm = FK01.gstrHIN_BNR4 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR4 & "名"
                 Case 5
-                    uTypColData.JpnColNm = AppCommon.gstrHIN_BNR5 & "ｺｰﾄﾞ・" & AppCommon.gstrHIN_BNR5 & "名"
+                    uTypColData.JpnColNm = FK01.gstrHIN_BNR5 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR5 & "名"
                 Case 6
-                    uTypColData.JpnColNm = AppCommon.gstrHIN_BNR6 & "ｺｰﾄﾞ・" & AppCommon.gstrHIN_BNR6 & "名"
+                    uTypColData.JpnColNm = FK01.gstrHIN_BNR6 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR6 & "名"
             End Select
             ' For x = 3 this gives "(HN.HIN_BNR_CD3 + ' ' + IsNull(HNB3.HIN_BNR_NM, '')) AS
             ' HIN_BNR_CD_NM3 ", and SaveColNm matches the alias.
@@ -609,50 +609,50 @@ Partial Public Class PurchaseDetailForm
         Next
 
         '商品区分1～5
-        If AppCommon.gstrHIN_KBN1 <> "" Then
+        If FK01.gstrHIN_KBN1 <> "" Then
             ' The same rule as the supplier classes applies: each product class column is
             ' added only when its label is not empty, with the label after "商品区分.".
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "商品区分." & AppCommon.gstrHIN_KBN1
+            uTypColData.JpnColNm = "商品区分." & FK01.gstrHIN_KBN1
             uTypColData.SqlColNm = "HN.HIN_KBN1 "
             uTypColData.SaveColNm = "HIN_KBN1"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrHIN_KBN2 <> "" Then
+        If FK01.gstrHIN_KBN2 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "商品区分." & AppCommon.gstrHIN_KBN2
+            uTypColData.JpnColNm = "商品区分." & FK01.gstrHIN_KBN2
             uTypColData.SqlColNm = "HN.HIN_KBN2 "
             uTypColData.SaveColNm = "HIN_KBN2"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrHIN_KBN3 <> "" Then
+        If FK01.gstrHIN_KBN3 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "商品区分." & AppCommon.gstrHIN_KBN3
+            uTypColData.JpnColNm = "商品区分." & FK01.gstrHIN_KBN3
             uTypColData.SqlColNm = "HN.HIN_KBN3 "
             uTypColData.SaveColNm = "HIN_KBN3"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrHIN_KBN4 <> "" Then
+        If FK01.gstrHIN_KBN4 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "商品区分." & AppCommon.gstrHIN_KBN4
+            uTypColData.JpnColNm = "商品区分." & FK01.gstrHIN_KBN4
             uTypColData.SqlColNm = "HN.HIN_KBN4 "
             uTypColData.SaveColNm = "HIN_KBN4"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
-        If AppCommon.gstrHIN_KBN5 <> "" Then
+        If FK01.gstrHIN_KBN5 <> "" Then
             uTypColData = New ExportDefinitions.gtypExpCol
-            uTypColData.JpnColNm = "商品区分." & AppCommon.gstrHIN_KBN5
+            uTypColData.JpnColNm = "商品区分." & FK01.gstrHIN_KBN5
             uTypColData.SqlColNm = "HN.HIN_KBN5 "
             uTypColData.SaveColNm = "HIN_KBN5"
             uTypColData.XlsDataType = ExportDefinitions.enmExpExcelFormat.xlText
             ExportDefinitions.gusrFK12_ColPivt.Add(uTypColData)
         End If
 
-        If AppCommon.gunyUSE_SOUKO = Definitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             '倉庫区分
             uTypColData = New ExportDefinitions.gtypExpCol
             uTypColData.JpnColNm = "倉庫区分名"

@@ -15,7 +15,7 @@ Imports ACOM01.MDL_COM01
 ''' </summary>
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
@@ -85,7 +85,7 @@ Partial Public Class PurchaseDetailForm
     '呼び出す補助入力機能のプログラムID
     Private Const C_HTUINP_PGID As String = "D21"
     '補助入力機能の実行ファイル名
-    Private Const C_HTUINP_EXENAME As String = "SeldaFen_D21.exe"
+    Private Const C_HTUINP_EXENAME As String = "FkHb_D21.exe"
 
     '共有フォルダ上の 明細表出力連携ファイルパス
     Private Const C_EXP_FMT_FILE_NM As String = "\wk_発注明細表ExpFmt.txt"

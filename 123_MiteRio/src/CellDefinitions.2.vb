@@ -306,7 +306,7 @@ Partial Module CellDefinitions
                 sb.AppendLine(" NOT DN.ZEIDEN_FL = " & 1 & " AND ")
             Else
                 Select Case .ZeiSyutuHou
-                    Case AppDefinitions.genmZeiSansyutu.Gyou
+                    Case FKDef.genmZeiSansyutu.Gyou
                         sb.AppendLine(" NOT (DN.ZEIDEN_FL = " & 1 & " AND B.ZEIOFF = 0 AND B.ZEI = 0 ) AND ")
                     Case Else
                         '行番号毎抽出の場合
@@ -325,47 +325,47 @@ Partial Module CellDefinitions
         sb.AppendLine("D31_SIR_HD AS H ")
         '基本明細
         sb.AppendLine("INNER JOIN D32_SIR_BD AS B ON ")
-        sb.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine(" B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '仕入先マスタ
         sb.AppendLine("INNER JOIN M42_SIRSK AS SK ON ")
-        sb.AppendLine(" SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine(" SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '伝区マスタ
         sb.AppendLine("INNER JOIN C06_DENKU AS DN ON ")
-        sb.AppendLine(" DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine(" DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '消込み集計（『'0'=消込済のみ』と'『2'=消込見込残のみ』指定のとき）
         If m_Joken.NeedKesiSyukei Then
             sb.AppendLine("LEFT JOIN WLS03_SIR_MIKESI AS KESI ON ")
             sb.AppendLine(" KESI.DATA_NO = B.DATA_NO AND KESI.MEI_SEQ = B.MEI_SEQ AND ")
-            sb.AppendLine(" KESI.TANID = '" & AppSettings.gstrTanmatu & "' AND KESI.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+            sb.AppendLine(" KESI.TANID = '" & FK01.gstrTanmatu & "' AND KESI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         End If
         '担当者
-        sb.AppendLine("LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '請求先
-        sb.AppendLine("LEFT JOIN M42_SIRSK AS SEQ ON SEQ.SIRSK_CD = H.SIHSK_CD AND SEQ.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M42_SIRSK AS SEQ ON SEQ.SIRSK_CD = H.SIHSK_CD AND SEQ.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '直送先
-        sb.AppendLine("LEFT JOIN M34_CHOKUSOSAKI AS CS ON CS.CHOKUSO_CD = H.CHOKUSO_CD AND CS.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M34_CHOKUSOSAKI AS CS ON CS.CHOKUSO_CD = H.CHOKUSO_CD AND CS.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '地区
-        sb.AppendLine("LEFT JOIN M27_TIKU AS TI ON  TI.TIKU_CD = H.TIKU_CD AND TI.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M27_TIKU AS TI ON  TI.TIKU_CD = H.TIKU_CD AND TI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '品種
-        sb.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON  HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M62_HIN_SYU AS HNS ON  HNS.HIN_SYU_CD = B.HIN_SYU_CD AND HNS.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '倉庫
-        sb.AppendLine("LEFT JOIN M50_SOUKO AS SO ON  SO.SOUKO_CD = B.SOUKO_CD AND SO.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M50_SOUKO AS SO ON  SO.SOUKO_CD = B.SOUKO_CD AND SO.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '品
-        sb.AppendLine("LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M52_HIN AS HN ON  HN.HIN_CD = B.HIN_CD AND HN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '品分類
         For i As Integer = 1 To 6
-            sb.AppendLine("LEFT JOIN M51_HIN_BNR AS HNB" & i & " ON  HNB" & i & ".HIN_BNR_KBN = '" & i & "' AND " & " HNB" & i & ".HIN_BNR_CD = HN.HIN_BNR_CD" & i & " AND HNB" & i & ".KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+            sb.AppendLine("LEFT JOIN M51_HIN_BNR AS HNB" & i & " ON  HNB" & i & ".HIN_BNR_KBN = '" & i & "' AND " & " HNB" & i & ".HIN_BNR_CD = HN.HIN_BNR_CD" & i & " AND HNB" & i & ".KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         Next
         '仕入先分類
         For i As Integer = 1 To 5
-            sb.AppendLine("LEFT JOIN M41_SIRSK_BNR AS SKB" & i & " ON  SKB" & i & ".SIRSK_BNR_KBN = '" & i & "' AND " & " SKB" & i & ".SIRSK_BNR_CD = SK.SIRSK_BNR_CD" & i & " AND SKB" & i & ".KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+            sb.AppendLine("LEFT JOIN M41_SIRSK_BNR AS SKB" & i & " ON  SKB" & i & ".SIRSK_BNR_KBN = '" & i & "' AND " & " SKB" & i & ".SIRSK_BNR_CD = SK.SIRSK_BNR_CD" & i & " AND SKB" & i & ".KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         Next
         '課税区分
         sb.AppendLine("LEFT JOIN M01_KAZEI_HD AS KZ ON " & " KZ.ZEIBUN = 2 AND KZ.KAZEI = B.KAZEI_CD ")
         '受注明細
-        sb.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN D07_JYU_BD AS JB ON JB.JDATA_NO = B.JDATA_NO AND JB.JMEI_SEQ = B.JMEI_SEQ AND JB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         '担当者（仕入先に設定されている担当者名）
-        sb.AppendLine("LEFT JOIN M29_TANTO AS SirTN ON SirTN.TAN_CD = SK.EIG_TNT_CD AND SirTN.KAISYA_CD = '" & AppSettings.gstrKaiCd & "' ")
+        sb.AppendLine("LEFT JOIN M29_TANTO AS SirTN ON SirTN.TAN_CD = SK.EIG_TNT_CD AND SirTN.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         Return sb.ToString
 

@@ -455,7 +455,7 @@ Partial Module CellDefinitions
                             drGet("KEY" & intLoop & "_CD") = " "
                         Else
                             drGet("KEY" & intLoop & "_CD") = _
-                                DateFormatUtil.Com06_DayFmt(DateFormatUtil.Com06_99toDD(drGet("KEY" & intLoop & "_CD").ToString))
+                                Com06.Com06_DayFmt(Com06.Com06_99toDD(drGet("KEY" & intLoop & "_CD").ToString))
                         End If
                     End If
                 Next

@@ -54,7 +54,7 @@ Partial Module CellDefinitions
             SQL.AppendLine("SELECT * FROM C15_UNYO WITH (UPDLOCK) WHERE ")
             SQL.AppendLine(" TAN_CD = '' AND ")
             SQL.AppendLine(" PG_ID = 'LS03' AND ")
-            SQL.AppendLine(" KAISYA_CD = '" & DateFormatUtil.Com06_ForSql(gstrKaiCd, False) & "' ")
+            SQL.AppendLine(" KAISYA_CD = '" & Com06.Com06_ForSql(gstrKaiCd, False) & "' ")
             RS = New DataSet
 
             ' A negative result from ExecuteAdapter counts as failure. The function then returns
@@ -599,7 +599,7 @@ Partial Module CellDefinitions
 
 
             Dim intUpd As Integer
-            Dim Com01Err As Com01Definitions.Com01Err
+            Dim Com01Err As Com01Def.Com01Err
 
             ' Each setting is written by its own statement. When one fails, the settings before it
             ' are already written and are not undone here.
@@ -608,25 +608,25 @@ Partial Module CellDefinitions
                 ' it holds the update text. It must be cleared before each statement.
                 SQL.Length = 0
                 SQL.AppendLine("UPDATE C15_UNYO SET ")
-                SQL.AppendLine(" KEY_NM = '" & DateFormatUtil.Com06_ForSql(ColKeyNm(intCnt), False) & "', ")
+                SQL.AppendLine(" KEY_NM = '" & Com06.Com06_ForSql(ColKeyNm(intCnt), False) & "', ")
                 ' UNYO_VAL uses an N'' literal so that Unicode text such as Japanese is kept as
                 ' entered. New value columns should keep the same prefix.
-                SQL.AppendLine(" UNYO_VAL = N'" & DateFormatUtil.Com06_ForSql(ColKeyVal(intCnt), False) & "', ")
+                SQL.AppendLine(" UNYO_VAL = N'" & Com06.Com06_ForSql(ColKeyVal(intCnt), False) & "', ")
                 SQL.AppendLine(" MNT_YMD ='" & gcnnMain.GetSvrTime(False) & "', ")
-                SQL.AppendLine(" INPMAN = '" & DateFormatUtil.Com06_ForSql(gstrInpMan, False) & "', ")
+                SQL.AppendLine(" INPMAN = '" & Com06.Com06_ForSql(gstrInpMan, False) & "', ")
                 ' CNTER goes up by one on every save, whether or not the value changed.
                 SQL.AppendLine(" CNTER = CNTER+1 ")
                 SQL.AppendLine("WHERE ")
-                SQL.AppendLine(" UNYO_KEY = '" & DateFormatUtil.Com06_ForSql(ColName(intCnt), False) & "' AND ")
+                SQL.AppendLine(" UNYO_KEY = '" & Com06.Com06_ForSql(ColName(intCnt), False) & "' AND ")
                 SQL.AppendLine(" TAN_CD = '' AND ")
                 SQL.AppendLine(" PG_ID = 'LS03' AND ")
-                SQL.AppendLine(" KAISYA_CD = '" & DateFormatUtil.Com06_ForSql(gstrKaiCd, False) & "' ")
+                SQL.AppendLine(" KAISYA_CD = '" & Com06.Com06_ForSql(gstrKaiCd, False) & "' ")
                 Com01Err = gcnnMain.RunSql(SQL.ToString, intUpd)
 
                 ' Any affected-row count other than exactly one leads to an insert, including zero
                 ' for a key not yet stored. A failed update skips the insert and reaches the error
                 ' branch below.
-                If Com01Err = Com01Definitions.Com01Err.Ok And intUpd <> 1 Then
+                If Com01Err = Com01Def.Com01Err.Ok And intUpd <> 1 Then
                     SQL.Length = 0
                     SQL.AppendLine("INSERT INTO C15_UNYO ")
                     SQL.AppendLine("(")
@@ -640,22 +640,22 @@ Partial Module CellDefinitions
                     SQL.AppendLine(") VALUES ( ")
                     ' The insert writes both TRK_YMD and MNT_YMD, while the update changes only
                     ' MNT_YMD. TRK_YMD therefore keeps the time of the first save.
-                    SQL.AppendLine("'" & DateFormatUtil.Com06_ForSql(gstrKaiCd, False) & "', 'LS03', ")
-                    SQL.AppendLine("'" & DateFormatUtil.Com06_ForSql(ColName(intCnt), False) & "', ")
-                    SQL.AppendLine("'" & DateFormatUtil.Com06_ForSql(ColKeyNm(intCnt), False) & "', ")
-                    SQL.AppendLine("　N'" & DateFormatUtil.Com06_ForSql(ColKeyVal(intCnt), False) & "', ")
+                    SQL.AppendLine("'" & Com06.Com06_ForSql(gstrKaiCd, False) & "', 'LS03', ")
+                    SQL.AppendLine("'" & Com06.Com06_ForSql(ColName(intCnt), False) & "', ")
+                    SQL.AppendLine("'" & Com06.Com06_ForSql(ColKeyNm(intCnt), False) & "', ")
+                    SQL.AppendLine("　N'" & Com06.Com06_ForSql(ColKeyVal(intCnt), False) & "', ")
                     SQL.AppendLine("'" & gcnnMain.GetSvrTime(False) & "', ")
                     SQL.AppendLine("'" & gcnnMain.GetSvrTime(False) & "', ")
-                    SQL.AppendLine("'" & DateFormatUtil.Com06_ForSql(gstrInpMan, False) & "' ")
+                    SQL.AppendLine("'" & Com06.Com06_ForSql(gstrInpMan, False) & "' ")
                     SQL.AppendLine(")")
                     Com01Err = gcnnMain.RunSql(SQL.ToString)
-                    If Com01Err = Com01Definitions.Com01Err.Ok Then
+                    If Com01Err = Com01Def.Com01Err.Ok Then
                     Else
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Function
                     End If
 
-                ElseIf Com01Err <> Com01Definitions.Com01Err.Ok Then
+                ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Function
 

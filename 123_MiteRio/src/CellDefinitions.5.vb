@@ -159,7 +159,7 @@ Partial Module CellDefinitions
                 If dr IsNot Nothing Then
                     ' As with SyukeiGokei, the enum cast accepts any integer without checking that
                     ' a member exists.
-                    .ZeiSyutuHou = CType(CInt(dr("UNYO_VAL")), AppDefinitions.genmZeiSansyutu)
+                    .ZeiSyutuHou = CType(CInt(dr("UNYO_VAL")), FKDef.genmZeiSansyutu)
                 End If
 
                 dr = dt.Rows.Find(prefix & "Hyoji_1")

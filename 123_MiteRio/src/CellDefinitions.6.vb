@@ -229,7 +229,7 @@ Partial Module CellDefinitions
             Case "型番・規格"
                 ' The header text comes from AppSettings, while ID keeps the fixed key. Lookups by
                 ' ID therefore still work when the configured title changes.
-                r_CellDef.JpnNm = AppSettings.gstrKIKAKU_TITLE
+                r_CellDef.JpnNm = FK01.gstrKIKAKU_TITLE
                 r_CellDef.fieldNm = "KIKAKU"
                 r_CellDef.fieldSQL = "B.KIKAKU"
                 r_CellDef.cellWidth = 84
@@ -400,37 +400,37 @@ Partial Module CellDefinitions
             ' Classification headers 1 to 6 take their titles from AppSettings. The supplier
             ' classifications below keep the ID as their header.
             Case "商品分類１"
-                r_CellDef.JpnNm = AppSettings.gstrHIN_BNR1
+                r_CellDef.JpnNm = FK01.gstrHIN_BNR1
                 r_CellDef.fieldNm = "HIN_BNR_NM1"
                 r_CellDef.fieldSQL = "ISNULL(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1"
                 r_CellDef.cellWidth = 100
 
             Case "商品分類２"
-                r_CellDef.JpnNm = AppSettings.gstrHIN_BNR2
+                r_CellDef.JpnNm = FK01.gstrHIN_BNR2
                 r_CellDef.fieldNm = "HIN_BNR_NM2"
                 r_CellDef.fieldSQL = "ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2"
                 r_CellDef.cellWidth = 100
 
             Case "商品分類３"
-                r_CellDef.JpnNm = AppSettings.gstrHIN_BNR3
+                r_CellDef.JpnNm = FK01.gstrHIN_BNR3
                 r_CellDef.fieldNm = "HIN_BNR_NM3"
                 r_CellDef.fieldSQL = "ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3"
                 r_CellDef.cellWidth = 100
 
             Case "商品分類４"
-                r_CellDef.JpnNm = AppSettings.gstrHIN_BNR4
+                r_CellDef.JpnNm = FK01.gstrHIN_BNR4
                 r_CellDef.fieldNm = "HIN_BNR_NM4"
                 r_CellDef.fieldSQL = "ISNULL(HNB4.HIN_BNR_NM, '') AS HIN_BNR_NM4"
                 r_CellDef.cellWidth = 100
 
             Case "商品分類５"
-                r_CellDef.JpnNm = AppSettings.gstrHIN_BNR5
+                r_CellDef.JpnNm = FK01.gstrHIN_BNR5
                 r_CellDef.fieldNm = "HIN_BNR_NM5"
                 r_CellDef.fieldSQL = "ISNULL(HNB5.HIN_BNR_NM, '') AS HIN_BNR_NM5"
                 r_CellDef.cellWidth = 100
 
             Case "商品分類６"
-                r_CellDef.JpnNm = AppSettings.gstrHIN_BNR6
+                r_CellDef.JpnNm = FK01.gstrHIN_BNR6
                 r_CellDef.fieldNm = "HIN_BNR_NM6"
                 r_CellDef.fieldSQL = "ISNULL(HNB6.HIN_BNR_NM, '') AS HIN_BNR_NM6"
                 r_CellDef.cellWidth = 100

@@ -33,7 +33,7 @@ Partial Module CellDefinitions
                         .Key(2) = "伝票No"
                         .Key(3) = ""
                         .LineCount = 2
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("仕入先ｺｰﾄﾞ"))
                         .AddHyoji(2, MakeCellDef("仕入先略名"))
                         .AddHyoji(1, MakeCellDef("伝票No"))
@@ -73,7 +73,7 @@ Partial Module CellDefinitions
                         .Key(2) = "伝票No"
                         .Key(3) = ""
                         .LineCount = 2
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("商品ｺｰﾄﾞ"))
                         .AddHyoji(2, MakeCellDef("品名"))
                         .AddHyoji(1, MakeCellDef("倉庫"))
@@ -113,7 +113,7 @@ Partial Module CellDefinitions
                         .Key(2) = "仕入先"
                         .Key(3) = ""
                         .LineCount = 2
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("担当者名"))
                         .AddHyoji(2, MakeCellDef("発注No"))
                         .AddHyoji(1, MakeCellDef("仕入先ｺｰﾄﾞ"))
@@ -153,7 +153,7 @@ Partial Module CellDefinitions
                         .Key(2) = "伝票No"
                         .Key(3) = ""
                         .LineCount = 1
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("仕入先ｺｰﾄﾞ"))
                         .AddHyoji(1, MakeCellDef("仕入先略名"))
                         .AddHyoji(1, MakeCellDef("伝票No"))
@@ -181,7 +181,7 @@ Partial Module CellDefinitions
                         .Key(2) = "伝票No"
                         .Key(3) = ""
                         .LineCount = 1
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("商品ｺｰﾄﾞ"))
                         .AddHyoji(1, MakeCellDef("品名"))
                         .AddHyoji(1, MakeCellDef("型番・規格"))
@@ -209,7 +209,7 @@ Partial Module CellDefinitions
                         .Key(2) = "仕入先"
                         .Key(3) = ""
                         .LineCount = 1
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .AddHyoji(1, MakeCellDef("担当者名"))
                         .AddHyoji(1, MakeCellDef("仕入先ｺｰﾄﾞ"))
                         .AddHyoji(1, MakeCellDef("仕入先略名"))
@@ -235,7 +235,7 @@ Partial Module CellDefinitions
                         .Key(1) = "仕入先"
                         .Key(2) = "商品"
                         .Key(3) = ""
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .SyukeiGokei = SummaryMode.gokei
                         .ZeiKomi = False
                     End With
@@ -246,10 +246,10 @@ Partial Module CellDefinitions
                         .Key(1) = "税区分"
                         .Key(2) = "税率"
                         .Key(3) = ""
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then .JigyouCd = gstrInpJigyou
                         .SyukeiGokei = SummaryMode.gokei_zei
                         .ZeiKomi = True
-                        .ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Denpyo
+                        .ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo
                     End With
                 Case Else
                     PO_ErrMsg = "指定されたデフォルト条件はありません"
@@ -295,7 +295,7 @@ Partial Module CellDefinitions
                     .AddList("直送先", "直送先")
                     .AddList("伝票No", "伝票No")
                     .AddList("担当者", "担当者")
-                    If gunyGAIKOKU_RIYO = AppDefinitions.genmKyokaKbn.Ari Then
+                    If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                         .AddList("国内/海外", "国内/海外")
                         .AddList("通貨", "通貨")
                     End If

@@ -38,7 +38,7 @@ Partial Module CellDefinitions
         Public KesiAll As Boolean  '消し伝込む？
         Public KesiZan As Boolean  '消し伝残す？
         Public ZeiKomi As Boolean  '税込み？
-        Public ZeiSyutuHou As AppDefinitions.genmZeiSansyutu '消費税計算方法
+        Public ZeiSyutuHou As FKDef.genmZeiSansyutu '消費税計算方法
 
         '列順
         Public Display1Cells As List(Of CellDef)
@@ -182,7 +182,7 @@ Partial Module CellDefinitions
 
 
             Me.ZeiKomi = True
-            Me.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Denpyo
+            Me.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo
 
 
             Me.Display1Cells = New List(Of CellDef)
@@ -326,7 +326,7 @@ Partial Module CellDefinitions
                     Dim strKey As String = "仕入明細表" & "_" & MDL_LS03_Main.m_Joken.JokenNm & "_" & "幅"
 
                     Dim buf As String = ""
-                    Com05_IniGet(AppSettings.gstrMyPgIniFullPath, strKey, Me.Display1Cells.Count, buf)
+                    Com05_IniGet(FK01.gstrMyPgIniFullPath, strKey, Me.Display1Cells.Count, buf)
                     If buf <> "" Then
                         Dim size As Integer = 0
                         ' The string-to-Integer conversion throws on non-numeric text. The error

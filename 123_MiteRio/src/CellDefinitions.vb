@@ -102,7 +102,7 @@ Partial Module CellDefinitions
             If m_Joken.ZeiKomi = True Then
                 ' Per-line tax uses each row's own tax. Otherwise the lump-sum tax column depends
                 ' on which transaction types are selected.
-                If m_Joken.ZeiSyutuHou = AppDefinitions.genmZeiSansyutu.Gyou Then
+                If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                     'それぞれの行で税を計算し合計する
                     col.Add("(B.ZEIOFF + B.ZEI) AS KIN")
                 Else

@@ -59,7 +59,7 @@ exit_function:
         ' Saves the four "last used" export values, each under its own key. A key that is missing
         ' is created instead of updated.
         Dim RtnCode As Integer = -255
-        Dim rc As Com01Definitions.Com01Err
+        Dim rc As Com01Def.Com01Err
         Dim SQLSb As New System.Text.StringBuilder()
         Dim lngRecCnt As Integer
         Dim i As Integer
@@ -112,7 +112,7 @@ exit_function:
                 rc = gcnnMain.RunSql(SQLSb.ToString(), lngRecCnt)
                 ' When the UPDATE succeeds but does not affect exactly one row (for example 0 rows
                 ' the first time), an INSERT for the same key follows.
-                If rc = Com01Definitions.Com01Err.Ok And lngRecCnt <> 1 Then
+                If rc = Com01Def.Com01Err.Ok And lngRecCnt <> 1 Then
                     SQLSb.Length = 0
                     SQLSb.Append("INSERT INTO C15_UNYO (")
                     SQLSb.Append(" KAISYA_CD, PG_ID, ")
@@ -241,7 +241,7 @@ exit_function:
 
 
             '保存番号用条件名をセーブ
-            If AppSettings.FK01_WriteUnyoInfo("LS03", gstrInpMan, strPrefix & "JokenNm", PI_Joken.JkNm, PO_ErrMsg, True, True, "", "", "", "") < 0 Then
+            If FK01.FK01_WriteUnyoInfo("LS03", gstrInpMan, strPrefix & "JokenNm", PI_Joken.JkNm, PO_ErrMsg, True, True, "", "", "", "") < 0 Then
                 ' The name is written first. If a later step fails, the name row stays written and
                 ' the method returns -255.
                 GoTo exit_function
@@ -299,7 +299,7 @@ exit_function:
             SelColSb.Append(PI_Joken.JkColNm)
             ' lngSqlLen comes from DateFormatUtil.GetByteLength and is used below as the Substring
             ' length.
-            lngSqlLen = DateFormatUtil.GetByteLength(SelColSb.ToString)
+            lngSqlLen = Com06.GetByteLength(SelColSb.ToString)
 
             'INSERT ON C15_UNYO
             SQLSb.Length = 0

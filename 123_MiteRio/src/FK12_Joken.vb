@@ -78,7 +78,7 @@ exit_function:
         ' ExecuteAdapter reports Com01Err.Inv and leaves PO_JokenNo at 0.
         Dim RtnCode As Integer = -255
         Dim ds As DataSet = Nothing
-        Dim rc As Com01Definitions.Com01Err
+        Dim rc As Com01Def.Com01Err
         Dim sb As New System.Text.StringBuilder
 
         Try
@@ -104,7 +104,7 @@ exit_function:
                 PO_ErrMsg = "条件存在チェックに失敗しました"
                 GoTo exit_function
 
-            ElseIf rc = Com01Definitions.Com01Err.Inv Then
+            ElseIf rc = Com01Def.Com01Err.Inv Then
                 RtnCode = 15
                 GoTo exit_function
 
@@ -353,11 +353,11 @@ exit_function:
             sb.AppendLine(" PG_ID = 'LS03' AND ")
             sb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
-            Dim rc As Com01Definitions.Com01Err = gcnnMain.ExecuteAdapter(sb.ToString(), PO_ds, "")
+            Dim rc As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(sb.ToString(), PO_ds, "")
             If rc < 0 Then
                 PO_ErrMsg = "運用設定マスタから条件取得に失敗しました。"
                 GoTo exit_function
-            ElseIf rc = Com01Definitions.Com01Err.Inv Then
+            ElseIf rc = Com01Def.Com01Err.Inv Then
                 ' Com01Err.Inv is reported as 15 with a "condition already deleted" message,
                 ' separate from the -255 failure path.
                 PO_ErrMsg = "指定された条件は既に削除されています"

@@ -57,7 +57,7 @@ Public Module MDL_LS03_Main
     Public m_defaultJoken As New List(Of String)
 
     '' 処理中ウィンドウのインスタンス
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
 
     '仕入明細表達のシートレイアウト定数
     Public Const MC_DSN_HYO_START_ROW As Integer = 8            'デザインシートの表の開始行（始まる1の項目の行）

@@ -6,7 +6,7 @@ Imports System.Reflection
 Imports GrapeCity.Win.Editors
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '共通項目
 

@@ -1,5 +1,5 @@
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''リンク呼び出しモード
     Private Const C_SIRINP_EXENAME As String = "FkHb_D31.exe"
@@ -18,7 +18,7 @@ Partial Public Class PurchaseDetailForm
     ''' </summary>
     Private m_preKey() As String = {"", "", "", ""}
     Private m_curKey() As String = {"", "", "", ""}
-    Private m_keyNm() As String = {AppSettings.gstrKaiRyk, "", "", ""}
+    Private m_keyNm() As String = {FK01.gstrKaiRyk, "", "", ""}
 
     Public Sub New()
         ' この呼び出しは、Windows フォーム デザイナで必要です。
@@ -37,26 +37,26 @@ Partial Public Class PurchaseDetailForm
             ' CStr on a FormWindowState gives its number, which should match the form of the value
             ' written at close. Size and position are restored only for the normal state. A stored
             ' Minimized state restores nothing and keeps the designer bounds.
-            If (IniFileWriter.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", Temp) = 0 And Temp <> "") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Temp) = 0 And Temp <> "") Then
                 If Temp = CStr(System.Windows.Forms.FormWindowState.Maximized) Then
                     Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 ElseIf Temp <> CStr(System.Windows.Forms.FormWindowState.Minimized) Then
-                    If (IniFileWriter.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Temp) = 0 And Temp <> "") Then Me.Width = CType(Temp, Integer)
-                    If (IniFileWriter.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Temp) = 0 And Temp <> "") Then Me.Height = CType(Temp, Integer)
-                    If (IniFileWriter.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", Temp) = 0 And Temp <> "") Then Me.Top = CType(Temp, Integer)
-                    If (IniFileWriter.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Temp) = 0 And Temp <> "") Then Me.Left = CType(Temp, Integer)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Temp) = 0 And Temp <> "") Then Me.Width = CType(Temp, Integer)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Temp) = 0 And Temp <> "") Then Me.Height = CType(Temp, Integer)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Temp) = 0 And Temp <> "") Then Me.Top = CType(Temp, Integer)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Temp) = 0 And Temp <> "") Then Me.Left = CType(Temp, Integer)
                 End If
             End If
 
             ' Preview is turned off only by a stored "0". A missing key or a failed read leaves it
             ' checked.
-            If (IniFileWriter.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Me.Name, "Preview", Temp) = 0 And Temp = "0") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", Temp) = 0 And Temp = "0") Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
-            MDL_LS03_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & AppSettings.gstrPgID & "_" & AppSettings.gstrPgNm & ".xlsx"
+            MDL_LS03_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' The control sent to back last is docked first. So pnlTitle and pnlFoot are laid out
             ' before pnl1, and pnl1's Fill takes only the space they leave.
@@ -71,18 +71,18 @@ Partial Public Class PurchaseDetailForm
             If SetSpdDefine() <> 0 Then Exit Sub
 
             '仕入削除権限取得
-            If (AppSettings.FK01_GetKengen(C_SIRINP_PGID, AppSettings.gstrInpMan, _purchaseEntryPermission, strErrMsg) <> 0) Then Exit Sub
-            IniFileWriter.Com05_PathBuild(AppSettings.gstrExeDirNm, C_SIRINP_EXENAME, m_exePath_SirInp)
+            If (FK01.FK01_GetKengen(C_SIRINP_PGID, FK01.gstrInpMan, _purchaseEntryPermission, strErrMsg) <> 0) Then Exit Sub
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_SIRINP_EXENAME, m_exePath_SirInp)
 
-            If (AppSettings.FK01_GetKengen(C_KEIINP_PGID, AppSettings.gstrInpMan, _importCostEntryPermission, strErrMsg) <> 0) Then Exit Sub
-            IniFileWriter.Com05_PathBuild(AppSettings.gstrExeDirNm, C_KEIINP_EXENAME, m_exePath_KeiInp)
+            If (FK01.FK01_GetKengen(C_KEIINP_PGID, FK01.gstrInpMan, _importCostEntryPermission, strErrMsg) <> 0) Then Exit Sub
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_KEIINP_EXENAME, m_exePath_KeiInp)
 
             Dim strJokenNm As String
 
             'ソート用コンボボックス初期化
             CellDefinitions.SetSortCombo(cboKey1, cboKey2, cboKey3)
             '事業所コンボ設定
-            ComboHelper.FK04_SetCombo_Jigyou(True, strErrMsg, _businessCombo2)
+            FK04.FK04_SetCombo_Jigyou(True, strErrMsg, _businessCombo2)
 
             ' The order of this list fixes each layout's index. It must be filled before
             ' ReadZenkaiNm, which takes element 0 as its fallback name.
@@ -107,7 +107,7 @@ Partial Public Class PurchaseDetailForm
             ' InvariantInfo keeps the yyyyMM digits Gregorian even when the user's culture uses
             ' the Japanese era calendar. The range starts on day 01 of the current month.
             txtDenYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-            txtDenYmdTo.Text = DateFormatUtil.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtDenYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
             txtSirskCd.Text = MDL_LS03_Main.m_Joken.SirskCd
             txtSirskCd.CdCheck()
@@ -138,9 +138,9 @@ Partial Public Class PurchaseDetailForm
         Try
             ' A negative result leaves through Finally, which switches to InitErr only when a
             ' message was set.
-            If AppSettings.FK01_UpdateActivePG(AppSettings.gstrPgID, Me.Handle, strErrMsg) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then Exit Sub
 
-            Call ControlDefaults.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, Me.GcShortcut1, Nothing, True)
 
             Call SubChangeMode(MyMode.Init)
         Catch ex As Exception
@@ -167,30 +167,30 @@ Partial Public Class PurchaseDetailForm
         Catch ex As Exception
         End Try
 
-        Call AppSettings.FK01_WriteUnyoInfo("LS03", AppSettings.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, strErrMsg, True, True, "", "", "", "")
-        Call AppSettings.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteUnyoInfo("LS03", FK01.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, strErrMsg, True, True, "", "", "", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         ' Column widths are saved only while the spread is shown.
         If Me.spdMain.Visible Then SaveColumnWidth()
 
         ' State and bounds are saved even when maximized or minimized. The bounds are reapplied on
         ' the next open only when the saved state is normal.
-        Call IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
-        Call IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        Call IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Call IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Call IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         If chkPreview.Checked Then
-            Call IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            Call IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
     End Sub
 
     Private Sub FRM_LS03_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' F1 is ignored while a dropdown is open or the form is disabled.
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False Then
             If Me.Enabled = True Then
                 Select Case e.KeyCode
                     Case System.Windows.Forms.Keys.F1

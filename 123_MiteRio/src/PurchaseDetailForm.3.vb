@@ -12,7 +12,7 @@ Imports GrapeCity.Win
 Imports GrapeCity.Win.Editors
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     '===================================================================================================
     '処理概要  :スプレッド定義
@@ -241,7 +241,7 @@ Partial Public Class PurchaseDetailForm
 
             ' There are two progress stages, fetch then display. CancelClicked is polled once
             ' after the fetch and once per row while displaying.
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             'スプレッドを不可視化

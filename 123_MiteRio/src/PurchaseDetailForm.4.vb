@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread.Model
 #End Region
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "定数宣言"
@@ -550,9 +550,9 @@ Partial Public Class PurchaseDetailForm
         Try
             With m_Joken
 
-                ComboHelper.FK04_GetComboSelectIndex(CObj(cboKey1), .Key(1), True, 0, 0)
-                ComboHelper.FK04_GetComboSelectIndex(CObj(cboKey2), .Key(2), True, 0, 0)
-                ComboHelper.FK04_GetComboSelectIndex(CObj(cboKey3), .Key(3), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(cboKey1), .Key(1), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(cboKey2), .Key(2), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(cboKey3), .Key(3), True, 0, 0)
 
                 txtSirskCd.Text = .SirskCd
                 txtSirskCd.CdCheck()
@@ -563,7 +563,7 @@ Partial Public Class PurchaseDetailForm
                 txtHinCdTo.Text = .HinCdTo
                 txtHinCdTo.CdCheck()
 
-                ComboHelper.FK04_GetComboSelectIndex(CObj(_businessCombo2), .JigyouCd, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(CObj(_businessCombo2), .JigyouCd, True, 0, 0)
 
                 txtTanCd.Text = .TanCd
                 txtTanCd.CdCheck()

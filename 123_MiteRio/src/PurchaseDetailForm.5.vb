@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub spdMain_AutoSortedColumn(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.AutoSortedColumnEventArgs) Handles spdMain.AutoSortedColumn
         Dim l As Integer
@@ -20,10 +20,10 @@ Partial Public Class PurchaseDetailForm
             ' with white.
             If _reportSheet.Cells(l - 1, 0).Text = "" Then
                 _reportSheet.Cells(l, 1, l + MDL_LS03_Main.m_Joken.LineCount - 1, _reportSheet.ColumnCount - 1).BackColor = Color.White
-            ElseIf _reportSheet.Cells(l - 1, 1).BackColor = AppSettings.gcolorLightBlue Then
+            ElseIf _reportSheet.Cells(l - 1, 1).BackColor = FK01.gcolorLightBlue Then
                 _reportSheet.Cells(l, 1, l + MDL_LS03_Main.m_Joken.LineCount - 1, _reportSheet.ColumnCount - 1).BackColor = Color.White
             Else
-                _reportSheet.Cells(l, 1, l + MDL_LS03_Main.m_Joken.LineCount - 1, _reportSheet.ColumnCount - 1).BackColor = AppSettings.gcolorLightBlue
+                _reportSheet.Cells(l, 1, l + MDL_LS03_Main.m_Joken.LineCount - 1, _reportSheet.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
             End If
         Next
 
@@ -49,7 +49,7 @@ Partial Public Class PurchaseDetailForm
         Dim strEntryPG As String
         Dim strKidoPG As String
 
-        Dim enmType As AppDefinitions.genmSirDenTypeFl
+        Dim enmType As FKDef.genmSirDenTypeFl
 
         Try
             ' Sheets 1 and 2 do not hold slip rows in this format, so double-clicks on them are
@@ -64,7 +64,7 @@ Partial Public Class PurchaseDetailForm
             ' The second field selects the target program: import-cost slips open D33, all other
             ' slips open D31.
             enmType = CInt(strPkey(1))
-            If enmType = AppDefinitions.genmSirDenTypeFl.ImportCost Then
+            If enmType = FKDef.genmSirDenTypeFl.ImportCost Then
                 ' Either edit or view permission is enough to open the entry program; with
                 ' neither, nothing happens.
                 If FK01_Kengen_CanEdit(_importCostEntryPermission) = False And FK01_Kengen_CanSyokai(_importCostEntryPermission) = False Then Exit Sub
@@ -162,7 +162,7 @@ Partial Public Class PurchaseDetailForm
     Private Function ReadPgHandle(ByVal PI_PgId As String, _
                                   ByRef PO_ErrMsg As String) As Integer
         Dim strSQL As String
-        Dim stat As Com01Definitions.Com01Err
+        Dim stat As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
 
         ReadPgHandle = -255
@@ -193,7 +193,7 @@ Partial Public Class PurchaseDetailForm
             End If
 
             ' Com01Err.Inv from the adapter is treated as "no matching row".
-            If stat = Com01Definitions.Com01Err.Inv Then
+            If stat = Com01Def.Com01Err.Inv Then
                 ReadPgHandle = 15
                 Exit Try
             End If
@@ -258,7 +258,7 @@ Partial Public Class PurchaseDetailForm
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
 
             ' 進捗状況フォーム表示
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' 帳票データ作成
@@ -538,7 +538,7 @@ Partial Public Class PurchaseDetailForm
                 End If
 
                 ' 進捗状況フォーム表示
-                m_frmSyori = New ProgressForm(Me, True, {"データ出力中"})
+                m_frmSyori = New FRM_COM09_001(Me, True, {"データ出力中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
 
                 ' 帳票データ作成

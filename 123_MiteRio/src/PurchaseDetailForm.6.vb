@@ -5,7 +5,7 @@ Imports AdvanceSoftware.VBReport
 ''' <remarks>
 ''' </remarks>
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''****** 印刷関連 ************************
 
@@ -329,7 +329,7 @@ Partial Public Class PurchaseDetailForm
 
                         Select Case excelCell.format
                             Case CellDefinitions.enmOutFormat.day
-                                .Cell("**項目", startX, startY).Value = DateFormatUtil.Com06_DayFmt(DateFormatUtil.Com06_99toDD(CStr(PI_row(excelCell.fieldNm))))
+                                .Cell("**項目", startX, startY).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(excelCell.fieldNm))))
                             Case Else
                                 Select Case excelCell.cellType
                                     Case CellDefinitions.enmCellType.LeftTxt, CellDefinitions.enmCellType.RightTxt, CellDefinitions.enmCellType.CenterTxt  'テキスト

@@ -264,7 +264,7 @@ Partial Public Class PurchaseDetailForm
     End Function
 
     Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        Call PrinterUtil.Com02_JudgeVBReportError(XlsxReport1, e)
+        Call Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
 #End Region

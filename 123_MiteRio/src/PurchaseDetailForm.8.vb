@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Builds gusrFK12_ColEdit, the ordered list of columns that can be exported. The order of the
@@ -248,7 +248,7 @@ Partial Public Class PurchaseDetailForm
         gusrFK12_ColEdit.Add(typus1)
 
         '--- 2021/01/25 No.880対応 Add Start --------------------------------------------
-        If AppSettings.gunyGAIKOKU_RIYO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New ExportSettings.gtypExpCol
             '入力値を保存
             typus1.JpnColNm = "直送先住所3"
@@ -300,7 +300,7 @@ Partial Public Class PurchaseDetailForm
         gusrFK12_ColEdit.Add(typus1)
 
         ' Ship Via, currency and rate are offered only when foreign trade is enabled.
-        If AppSettings.gunyGAIKOKU_RIYO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New ExportSettings.gtypExpCol
             '入力値を保存
             typus1.JpnColNm = "Ship Via"
@@ -458,7 +458,7 @@ Partial Public Class PurchaseDetailForm
 
         ' The warehouse code and name are offered only when warehouses are in use. The name
         ' expression needs the SO alias.
-        If AppSettings.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New ExportSettings.gtypExpCol
             '入力値を保存
             typus1.JpnColNm = "倉庫コード"                                         '20210304 Update No.1062
@@ -580,7 +580,7 @@ Partial Public Class PurchaseDetailForm
 
         ' Pack quantity and case count are offered only when that setting is Ari. Both are whole
         ' numbers: 12345 displays as 12,345.
-        If AppSettings.gunyUSE_IRISU_CASE = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
 
             typus1 = New ExportSettings.gtypExpCol
             '入力値を保存
@@ -679,7 +679,7 @@ Partial Public Class PurchaseDetailForm
         typus1.FormatStr = "#,##0"
         gusrFK12_ColEdit.Add(typus1)
 
-        If AppSettings.gunyGAIKOKU_RIYO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             ' With foreign trade on, HAIFU_TANKA and JUR_HAIFU_TANKA carry allocation captions.
             ' With it off, the Else branch exports the same SQL columns under the same save keys,
             ' only with different captions. A saved selection therefore refers to the same data in
@@ -725,7 +725,7 @@ Partial Public Class PurchaseDetailForm
             gusrFK12_ColEdit.Add(typus1)
         End If
         ' The allocated amount exists in the list only when foreign trade is enabled.
-        If AppSettings.gunyGAIKOKU_RIYO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New ExportSettings.gtypExpCol
             '入力値を保存
             typus1.JpnColNm = "配賦金額"                                             '20210304 Update No.1046
@@ -747,7 +747,7 @@ Partial Public Class PurchaseDetailForm
 
         ' Foreign-currency unit price and amount are fixed at four decimals, for example
         ' 1,200.5000. They are added only with foreign trade enabled.
-        If AppSettings.gunyGAIKOKU_RIYO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New ExportSettings.gtypExpCol
             '入力値を保存
             typus1.JpnColNm = "外貨単価"                                      '20210304 Update No.1050
@@ -889,7 +889,7 @@ Partial Public Class PurchaseDetailForm
         End If
 
         ' Only GAIKOKU_FL = 1 is '海外'. NULL and every other value count as '国内'.
-        If AppSettings.gunyGAIKOKU_RIYO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New ExportSettings.gtypExpCol
             '入力値を保存
             typus1.JpnColNm = "国内・海外"                                                  '20210304 Update No.1009
@@ -992,7 +992,7 @@ Partial Public Class PurchaseDetailForm
 
         ' The warehouse category, like the warehouse code, depends on the warehouse setting. Its
         ' expression needs the SO alias.
-        If AppSettings.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New ExportSettings.gtypExpCol
             typus1.JpnColNm = "倉庫区分名"                                               '20210304 Update No.1061
             ' The alias SOUKO_KBN replaces the numeric code with its name, so the exported column

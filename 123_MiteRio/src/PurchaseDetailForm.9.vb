@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread.DrawingSpace
 Imports GrapeCity.Win.Editors
 
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "EXCEL出力_ピボットデータ設定"
     ' ﾒｿｯﾄﾞ名 Excel出力_ピボットデータ設定

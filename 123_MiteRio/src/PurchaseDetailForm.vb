@@ -11,7 +11,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class PurchaseDetailForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -81,9 +81,9 @@ Partial Public Class PurchaseDetailForm
 
     '実行FLG
     Private Const C_SIRINP_PGID As String = "D31"
-    Private Const C_SIRINP_EXENAME As String = "SeldaFen_D31.exe"
+    Private Const C_SIRINP_EXENAME As String = "FkHb_D31.exe"
     Private Const C_KEIINP_PGID As String = "D33"
-    Private Const C_KEIINP_EXENAME As String = "SeldaFen_D33.exe"
+    Private Const C_KEIINP_EXENAME As String = "FkHb_D33.exe"
 
     ''' <summary>
     ''' Both names start with a backslash, so a folder prefix placed before them needs no trailing

@@ -26,7 +26,7 @@ Partial Public Class PurchaseDetailForm2
             End If
 
             'プリンタ名情報をiniに書く
-            IniFileWriter.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
 
             ' OK is set only after both checks pass and the printer name is written. The caller
             ' can treat OK as "conditions stored".
@@ -60,13 +60,13 @@ Partial Public Class PurchaseDetailForm2
     ''' visibility set in the designer. Hidden controls are still filled and read like the others.
     ''' </summary>
     Private Sub SetHyojiCtrl()
-        If AppSettings.gunyUSE_SOUKO = 0 Then
+        If FK01.gunyUSE_SOUKO = 0 Then
             txtSoukoCd.Visible = False
             lblSoukoNm.Visible = False
             lblSoukoTitle.Visible = False
         End If
 
-        If AppSettings.gunyUSE_IRISU_CASE = 0 Then
+        If FK01.gunyUSE_IRISU_CASE = 0 Then
             Me.lblIriSurTitle.Visible = False
             Me.txtIriSurFr.Visible = False
             Me.txtIriSurTo.Visible = False
@@ -75,7 +75,7 @@ Partial Public Class PurchaseDetailForm2
             Me.txtCaseSurTo.Visible = False
         End If
 
-        If AppSettings.gunyGAIKOKU_RIYO = 0 Then
+        If FK01.gunyGAIKOKU_RIYO = 0 Then
             Me.lblShipVia_Title.Visible = False
             Me.txtShipVia.Visible = False
             Me.lblShipVia_Fukumu.Visible = False
@@ -113,9 +113,9 @@ Partial Public Class PurchaseDetailForm2
 
             With MDL_LS03_Main.m_Joken
 
-                ComboHelper.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)
-                ComboHelper.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)
-                ComboHelper.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)
 
                 Me.TotalOnCheck1.Checked = .GokeiOn(1)
                 Me.TotalOnCheck2.Checked = .GokeiOn(2)
@@ -149,7 +149,7 @@ Partial Public Class PurchaseDetailForm2
                 If .SyukeiGokei = CellDefinitions.SummaryMode.gokei_zei Then
                     '消費税合計表は税込を変更不可にする
                     Me.chkZeiKomi.Enabled = False
-                    Me.chkZeiKomi.BackColor = ControlDefaults.lockedBackColor
+                    Me.chkZeiKomi.BackColor = CtlDef.lockedBackColor
                 Else
                     Me.chkZeiKomi.Enabled = True
                     Me.chkZeiKomi.BackColor = Color.Transparent
@@ -201,7 +201,7 @@ Partial Public Class PurchaseDetailForm2
                 Me.AccountingOnCheck.Checked = .KeijoOn
                 Me.chkKeijoOff.Checked = .KeijoOff
 
-                ComboHelper.FK04_GetComboSelectIndex(BusinessCombo, .JigyouCd, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(BusinessCombo, .JigyouCd, True, 0, 0)
 
                 Me.txtBukaCd.Text = .BukaCd
                 ' Each code box gets CdCheck straight after its text is set, so the check runs on
@@ -254,7 +254,7 @@ Partial Public Class PurchaseDetailForm2
                 Me.ChangeDateFromBox.Text = .ChgYmdFr
                 Me.ChangeDateToBox.Text = .ChgYmdTo
 
-                ComboHelper.FK04_GetComboSelectIndex(cboDenkuRm, .DenkuCd, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboDenkuRm, .DenkuCd, True, 0, 0)
 
                 Me.txtSoukoCd.Text = .SoukoCd
                 Me.txtSoukoCd.CdCheck()
@@ -297,8 +297,8 @@ Partial Public Class PurchaseDetailForm2
                 End If
 
                 ' These two combos pass -1 where the other combos pass 0.
-                ComboHelper.FK04_GetComboSelectIndex(ItemTypeCombo, .HinSyuCd, True, -1, 0)
-                ComboHelper.FK04_GetComboSelectIndex(TaxTypeCombo, .KazeiCd, True, -1, 0)
+                FK04.FK04_GetComboSelectIndex(ItemTypeCombo, .HinSyuCd, True, -1, 0)
+                FK04.FK04_GetComboSelectIndex(TaxTypeCombo, .KazeiCd, True, -1, 0)
 
                 If Trim(.JurFr) = "" Then
                     Me.txtJurFr.Text = ""
@@ -402,7 +402,7 @@ Partial Public Class PurchaseDetailForm2
                 Me.SupplierGroupCodeBox5.CdCheck()
 
                 Me.txtSirSime.Text = .SirskSime
-                ComboHelper.FK04_GetComboSelectIndex(Me.SupplierBusinessCombo, .SirJigyouCd, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(Me.SupplierBusinessCombo, .SirJigyouCd, True, 0, 0)
                 Me.txtSirBukaCd.Text = .SirBukaCd
                 Me.txtSirBukaCd.CdCheck()
                 Me.txtSirTanCd.Text = .SirTanCd
@@ -446,7 +446,7 @@ Partial Public Class PurchaseDetailForm2
                     Me.pnlKoumokuGoukei.Visible = True
 
                     '合計表はページ区切り無し
-                    chkKaiPage.BackColor = ControlDefaults.lockedBackColor
+                    chkKaiPage.BackColor = CtlDef.lockedBackColor
                     chkKaiPage.Enabled = False
                     chkKaiPage.Checked = False
                 Else

@@ -91,7 +91,7 @@ Partial Public Class PurchaseDetailForm2
             If intRtn < 0 Then Exit Sub
 
             ' 操作ログ書込み
-            AppSettings.FK01_WriteOpeLog("条件保存", jokenNm)
+            FK01.FK01_WriteOpeLog("条件保存", jokenNm)
 
             ' 条件を保存
             intRtn = UpdateJokenDB(jokenNm, MDL_LS03_Main.m_Joken, SLErrMsg)
@@ -140,7 +140,7 @@ Partial Public Class PurchaseDetailForm2
             Me.Cursor = Cursors.WaitCursor
 
             ' 条件削除ログ書込み
-            AppSettings.FK01_WriteOpeLog("条件削除", Me.cboJoken.SelectedItem.Text)
+            FK01.FK01_WriteOpeLog("条件削除", Me.cboJoken.SelectedItem.Text)
 
             ' 条件を削除
             If FK12_Joken.DeleteJokenFromDB(Me.cboJoken.SelectedItem.Text, SLErrMsg) < 0 Then
@@ -188,7 +188,7 @@ Partial Public Class PurchaseDetailForm2
 
         Try
             ' トランザクション開始
-            If AppSettings.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> 0 Then
                 SLErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -200,7 +200,7 @@ Partial Public Class PurchaseDetailForm2
             '前回選択した条件
             If CellDefinitions.SaveUserJoken(MDL_LS03_Main.m_Joken.JokenNm, PI_Joken, SLErrMsg) < 0 Then Exit Try
 
-            AppSettings.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             ' The flag is cleared right after the commit, so Finally never rolls back committed
             ' work.
             BeginTran = False
@@ -217,7 +217,7 @@ Partial Public Class PurchaseDetailForm2
 
             'ロールバック
             If intRtn <> 0 And BeginTran Then
-                AppSettings.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 BeginTran = False
             End If
 
@@ -895,8 +895,8 @@ Partial Public Class PurchaseDetailForm2
         Dim SLErrMsg As String = ""
 
         Try
-            Call IniFileWriter.Com05_IniSet(
-                            AppSettings.gstrMyPgIniFullPath,
+            Call Com05.Com05_IniSet(
+                            FK01.gstrMyPgIniFullPath,
                             "仕入明細表" & "_" & MDL_LS03_Main.m_Joken.JokenNm & "_幅",
                             Nothing,
                             "")
@@ -926,7 +926,7 @@ Partial Public Class PurchaseDetailForm2
             ' the system has associated with the file, and a missing file surfaces as the caught
             ' exception.
             If Trim(txtDesignSheetNm.Text) <> "" Then
-                Call System.Diagnostics.Process.Start(AppSettings.gstrXlsDirNm & "\" & MDL_LS03_Main.m_ExcelTemplateNm)
+                Call System.Diagnostics.Process.Start(FK01.gstrXlsDirNm & "\" & MDL_LS03_Main.m_ExcelTemplateNm)
             End If
         Catch ex As Exception
             Dim st As New StackTrace()

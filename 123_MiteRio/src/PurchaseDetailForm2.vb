@@ -23,7 +23,7 @@ Partial Public Class PurchaseDetailForm2
             '*********************************
             'ショートカットキー設定(Start)
             '*********************************
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, New String() { _
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() { _
                                 "cboJoken", _
                                 "GrandTotalOnCheck", _
                                 "spdOutputItem", _
@@ -56,17 +56,17 @@ Partial Public Class PurchaseDetailForm2
                 SpdComm.SetFocusIndicator(spdOutputItem)
             End With
 
-            lblHinNm2Title.Text = AppSettings.gstrKIKAKU_TITLE
+            lblHinNm2Title.Text = FK01.gstrKIKAKU_TITLE
 
             'コンボ設定----------------------------------------------
             ' 事業所
-            ComboHelper.FK04_SetCombo_Jigyou(True, WW_ErrSW, BusinessCombo, SupplierBusinessCombo)
+            FK04.FK04_SetCombo_Jigyou(True, WW_ErrSW, BusinessCombo, SupplierBusinessCombo)
             ' 伝区
-            ComboHelper.FK04_SetCombo_Denku_2(True, "1", "ON", WW_ErrSW, cboDenkuRm)
+            FK04.FK04_SetCombo_Denku_2(True, "1", "ON", WW_ErrSW, cboDenkuRm)
             ' 品種
-            ComboHelper.FK04_SetCombo_HinSyu(True, "1", WW_ErrSW, ItemTypeCombo)
+            FK04.FK04_SetCombo_HinSyu(True, "1", WW_ErrSW, ItemTypeCombo)
             '課税区分
-            ComboHelper.FK04_SetCombo_KazeiSir(True, WW_ErrSW, TaxTypeCombo)
+            FK04.FK04_SetCombo_KazeiSir(True, WW_ErrSW, TaxTypeCombo)
 
             ' Clears any error text left by the combo fills above, so none of them can abort
             ' the dialog.
@@ -89,17 +89,17 @@ Partial Public Class PurchaseDetailForm2
             txtBikou.MaxLength = 20
             txtSirSime.MaxLength = 2
 
-            lblSirskKbnNm1.Text = AppSettings.gstrSIRSK_KBN1
-            lblSirskKbnNm2.Text = AppSettings.gstrSIRSK_KBN2
-            lblSirskKbnNm3.Text = AppSettings.gstrSIRSK_KBN3
-            lblSirskKbnNm4.Text = AppSettings.gstrSIRSK_KBN4
-            lblSirskKbnNm5.Text = AppSettings.gstrSIRSK_KBN5
+            lblSirskKbnNm1.Text = FK01.gstrSIRSK_KBN1
+            lblSirskKbnNm2.Text = FK01.gstrSIRSK_KBN2
+            lblSirskKbnNm3.Text = FK01.gstrSIRSK_KBN3
+            lblSirskKbnNm4.Text = FK01.gstrSIRSK_KBN4
+            lblSirskKbnNm5.Text = FK01.gstrSIRSK_KBN5
 
-            lblHinKbnNm1.Text = AppSettings.gstrHIN_KBN1
-            lblHinKbnNm2.Text = AppSettings.gstrHIN_KBN2
-            lblHinKbnNm3.Text = AppSettings.gstrHIN_KBN3
-            lblHinKbnNm4.Text = AppSettings.gstrHIN_KBN4
-            lblHinKbnNm5.Text = AppSettings.gstrHIN_KBN5
+            lblHinKbnNm1.Text = FK01.gstrHIN_KBN1
+            lblHinKbnNm2.Text = FK01.gstrHIN_KBN2
+            lblHinKbnNm3.Text = FK01.gstrHIN_KBN3
+            lblHinKbnNm4.Text = FK01.gstrHIN_KBN4
+            lblHinKbnNm5.Text = FK01.gstrHIN_KBN5
             'ｿｰﾄ
             CellDefinitions.SetSortCombo(cboKey1, cboKey2, cboKey3)
 
@@ -125,16 +125,16 @@ Partial Public Class PurchaseDetailForm2
                 .orgMinValue = New Decimal(-9999999) '最小値(初期)
                 ' Decimal places for this pair come from AppSettings and are applied to both
                 ' display and input, so the two cannot disagree.
-                .SetDisplayFields(AppSettings.gKetaJUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaJUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
             End With
             With txtJurTo
                 .orgMaxValue = New Decimal(9999999)  '最大値(初期)
                 .orgMinValue = New Decimal(-9999999) '最小値(初期)
-                .SetDisplayFields(AppSettings.gKetaJUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaJUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
             End With
             With txtIriSurFr
                 .orgMaxValue = New Decimal(999999)  '最大値(初期)
@@ -169,30 +169,30 @@ Partial Public Class PurchaseDetailForm2
             With txtSurFr
                 .orgMaxValue = New Decimal(9999999)  '最大値(初期)
                 .orgMinValue = New Decimal(-9999999) '最小値(初期)
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             With txtSurTo
                 .orgMaxValue = New Decimal(9999999)  '最大値(初期)
                 .orgMinValue = New Decimal(-9999999) '最小値(初期)
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             With txtTankaFr
                 .orgMaxValue = New Decimal(999999999)  '最大値(初期)
                 .orgMinValue = New Decimal(-999999999) '最小値(初期)
-                .SetDisplayFields(AppSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(9, AppSettings.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
             With txtTankaTo
                 .orgMaxValue = New Decimal(999999999)  '最大値(初期)
                 .orgMinValue = New Decimal(-999999999) '最小値(初期)
-                .SetDisplayFields(AppSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(9, AppSettings.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
             With txtKinFr
                 ' 99999999999 does not fit in an Integer, so the literal is a Long and the
@@ -251,24 +251,24 @@ Partial Public Class PurchaseDetailForm2
             Dim WW_PrinterSelect As String = ""
             ' The section name is this form's name with "002" replaced by "001". A printer is
             ' taken only when the call returns 0 and leaves non-empty text in WW_ErrMsg.
-            If (IniFileWriter.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", WW_ErrMsg) = 0 And WW_ErrMsg <> "") Then
+            If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", WW_ErrMsg) = 0 And WW_ErrMsg <> "") Then
                 WW_PrinterSelect = Trim(WW_ErrMsg)
             End If
 
             ' A non-empty result is selected below. An empty one falls back to
             ' strDefultPrinter.
-            Dim WW_CheckPrinter As String = PrinterUtil.Com02_CheckWanPrinter(WW_PrinterSelect, "", False)
+            Dim WW_CheckPrinter As String = Com02.Com02_CheckWanPrinter(WW_PrinterSelect, "", False)
 
-            Dim setPrinterList() As String = ComboHelper.FK04_GetPrinter(strDefultPrinter)
+            Dim setPrinterList() As String = FK04.FK04_GetPrinter(strDefultPrinter)
 
             For i As Integer = 0 To setPrinterList.Length - 1
                 cboPrinter.AddList(setPrinterList(i), setPrinterList(i))
             Next
 
             If WW_CheckPrinter <> "" Then
-                ComboHelper.FK04_GetComboSelectIndex(cboPrinter, WW_CheckPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, WW_CheckPrinter, True, 0, 1)
             Else
-                ComboHelper.FK04_GetComboSelectIndex(cboPrinter, strDefultPrinter, True, 0, 1)
+                FK04.FK04_GetComboSelectIndex(cboPrinter, strDefultPrinter, True, 0, 1)
 
                 ' Only in the fallback path: if no item matched, the first printer is chosen.
                 ' An empty list leaves SelectedIndex at -1.
@@ -336,7 +336,7 @@ Partial Public Class PurchaseDetailForm2
 
         ' While a custom drop-down is open, its keys belong to it, so Enter or Escape does not
         ' leave the dialog.
-        If ControlDefaults.GetCustomControlIsDroppedDown(ActiveControl) Then Return
+        If CtlDef.GetCustomControlIsDroppedDown(ActiveControl) Then Return
         ' Ignores keys while the form is disabled, such as during a running operation.
         If Not Me.Enabled Then Return
 

@@ -22,9 +22,9 @@ Partial Public Class LedgerSearchForm
             With MDL_LS04_Main.m_Joken
 
                 '条件設定
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)                             'key1
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)                             'key2
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)                             'key3
+                FK04.FK04_GetComboSelectIndex(cboKey1, .Key(1), True, 0, 0)                             'key1
+                FK04.FK04_GetComboSelectIndex(cboKey2, .Key(2), True, 0, 0)                             'key2
+                FK04.FK04_GetComboSelectIndex(cboKey3, .Key(3), True, 0, 0)                             'key3
 
                 chkGokeiOn1.Checked = .GokeiOn(1)
                 chkGokeiOn2.Checked = .GokeiOn(2)
@@ -94,7 +94,7 @@ Partial Public Class LedgerSearchForm
                         radTorihikiAll.Checked = True
                 End Select
 
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboJigyou, .JigyouCd, True, 0, 0)                         '事業所
+                FK04.FK04_GetComboSelectIndex(cboJigyou, .JigyouCd, True, 0, 0)                         '事業所
                 txtBukaCd.Text = .BukaCd                                                    '部課CD
                 txtBukaCd.CdCheck()
                 txtTanCd.Text = .TanCd                                                      '担当者CD
@@ -111,9 +111,9 @@ Partial Public Class LedgerSearchForm
                 txtInpman.CdCheck()
                 txtChgYmdFr.Text = .ChgYmdFr                                                '更新日開始
                 txtChgYmdTo.Text = .ChgYmdTo                                                '更新日終了
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboDenkuRm, .DenkuCd, True, 0, 0)                         '伝区
+                FK04.FK04_GetComboSelectIndex(cboDenkuRm, .DenkuCd, True, 0, 0)                         '伝区
                 chkGetFuriTe.Checked = .GetFuriTe
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboKoza, .KozaCd, True, 0, 0)                             '口座
+                FK04.FK04_GetComboSelectIndex(cboKoza, .KozaCd, True, 0, 0)                             '口座
 
                 '手形/金額/内未払金
                 txtTegNoFr.Text = .TegNoFr                                                  '手形No開始
@@ -175,7 +175,7 @@ Partial Public Class LedgerSearchForm
                 txtSirBnrCd5.Text = .SirskBnrCd5                                            '分類CD５
                 txtSirBnrCd5.CdCheck()
                 txtTokSime.Text = .SirskSime                                                '締日
-                ComboBoxHelper.FK04_GetComboSelectIndex(cboSirJigyou, .SirJigyouCd, True, 0, 0)                   '事業所
+                FK04.FK04_GetComboSelectIndex(cboSirJigyou, .SirJigyouCd, True, 0, 0)                   '事業所
                 txtSirBukaCd.Text = .SirBukaCd                                              '部課CD
                 txtSirBukaCd.CdCheck()
                 txtSirTanCd.Text = .SirTanCd                                                '担当者CD
@@ -513,7 +513,7 @@ Partial Public Class LedgerSearchForm
             End If
 
             'OPEログ書き込み
-            AppContext.FK01_WriteOpeLog("条件上書", cboJoken.SelectedItem.Text)
+            FK01.FK01_WriteOpeLog("条件上書", cboJoken.SelectedItem.Text)
 
             UpdateJokenDB(cboJoken.SelectedItem.Text, MDL_LS04_Main.m_Joken, ErrMsg)
 
@@ -613,7 +613,7 @@ Partial Public Class LedgerSearchForm
 			End If
 
 			'OPEログ書き込み
-			AppContext.FK01_WriteOpeLog("条件保存", vName)
+			FK01.FK01_WriteOpeLog("条件保存", vName)
 
 			' The new set is written under vName, the same text now selected in the combo.
 			funcReturn = UpdateJokenDB(vName, MDL_LS04_Main.m_Joken, ErrMsg)
@@ -656,7 +656,7 @@ Partial Public Class LedgerSearchForm
 			Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
 			'OPEログ書き込み
-			AppContext.FK01_WriteOpeLog("条件削除", cboJoken.SelectedItem.Text)
+			FK01.FK01_WriteOpeLog("条件削除", cboJoken.SelectedItem.Text)
 
 			If FK12_Joken.DeleteJokenFromDB(cboJoken.SelectedItem.Text, ErrMsg) < 0 Then
 				Exit Try

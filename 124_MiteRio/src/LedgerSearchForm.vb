@@ -101,7 +101,7 @@ Partial Public Class LedgerSearchForm
             Dim reportPrinter As String = Replace(Me.Name, "002", "001")
             ' A saved name is used only when the read returns 0 and the value is not empty;
             ' otherwise PrinterName stays empty.
-            If CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, reportPrinter, "ZenkaiPrinterName", IniPrinterName) = 0 And IniPrinterName <> "" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, reportPrinter, "ZenkaiPrinterName", IniPrinterName) = 0 And IniPrinterName <> "" Then
                 PrinterName = Trim(IniPrinterName)
             End If
 
@@ -258,7 +258,7 @@ Partial Public Class LedgerSearchForm
             ' The printer is saved only after both checks succeed, so a cancelled or rejected run
             ' leaves the remembered printer unchanged.
             Dim reportPrinter As String = Replace(Me.Name, "002", "001")
-            Call CommonFileChecks.Com05_IniSet(gstrMyPgIniFullPath, reportPrinter, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, reportPrinter, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
 
             ' DialogResult is set before Close so the caller receives OK.
             Me.DialogResult = System.Windows.Forms.DialogResult.OK

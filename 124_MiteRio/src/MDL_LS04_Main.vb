@@ -38,7 +38,7 @@ Module MDL_LS04_Main
     Public Const MC_DSN_GOU_PAGEROW As Integer = 56
 
     'フォーム
-    Public m_frmSyori As ProgressForm = Nothing '処理中
+    Public m_frmSyori As FRM_COM09_001 = Nothing '処理中
 
     Public m_ExcelTemplateNm As String          '出力Excelテンプレート名
 
@@ -84,7 +84,7 @@ Module MDL_LS04_Main
         ''' 運用情報データのデータクラスからコピー
         ''' </summary>
         ''' <param name="PI_Unyo"></param>
-        Sub CopyItem(ByRef PI_Unyo As AppContext.gtypUnyoInfo)
+        Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
             Me.TAN_CD = PI_Unyo.TAN_CD '担当者コード
             Me.PGID = PI_Unyo.PGID
             Me.KEY_NM = PI_Unyo.KEY_NM
@@ -132,15 +132,15 @@ Module MDL_LS04_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             'AppContext初期処理
-            AppContext.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
             ' A non-zero result exits without calling FK01_Finalize. Any non-empty strMsg is still
             ' shown by the Finally block.
-            If AppContext.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub
+            If FK01.FK01_Initialize(True, strMsg) <> 0 Then Exit Sub
 
             '--------------------------------------------------------------------------------
             'オペレーションログ出力
             '--------------------------------------------------------------------------------
-            AppContext.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
             Using fmMain As New PaymentDetailForm
                 ' The message loop is skipped when the form's DialogResult is already Abort after
                 ' construction.
@@ -150,7 +150,7 @@ Module MDL_LS04_Main
             End Using
 
             'AppContext終了処理
-            AppContext.FK01_Finalize()
+            FK01.FK01_Finalize()
 
         Catch ex As Exception
             'エラートラップ

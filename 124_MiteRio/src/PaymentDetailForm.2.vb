@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.Model
 Imports GrapeCity.Win.Editors
 
 Partial Public Class PaymentDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private m_cellList As New List(Of CellDef)
 
@@ -31,7 +31,7 @@ Partial Public Class PaymentDetailForm
 
             Me.pnl1.Dock = DockStyle.Fill
 
-            If (CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", stRetDec) = 0) And (stRetDec <> "") Then
+            If (Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", stRetDec) = 0) And (stRetDec <> "") Then
                 ' The saved value is the FormWindowState number, so "2" is maximized. On "1"
                 ' (minimized) nothing is restored and the designer size and position stay. Size
                 ' and position are only applied for a normal window.
@@ -40,18 +40,18 @@ Partial Public Class PaymentDetailForm
                 ElseIf (stRetDec = CStr(1)) Then
                     '何もしない
                 Else
-                    If (CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", stRetDec) = 0) And (stRetDec <> "") Then
+                    If (Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", stRetDec) = 0) And (stRetDec <> "") Then
                         ' The saved text is converted to an integer here. A non-numeric value
                         ' throws, and the Catch below aborts the whole constructor.
                         Me.Width = stRetDec
                     End If
-                    If (CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", stRetDec) = 0) And (stRetDec <> "") Then
+                    If (Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", stRetDec) = 0) And (stRetDec <> "") Then
                         Me.Height = stRetDec
                     End If
-                    If (CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", stRetDec) = 0) And (stRetDec <> "") Then
+                    If (Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", stRetDec) = 0) And (stRetDec <> "") Then
                         Me.Top = stRetDec
                     End If
-                    If (CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", stRetDec) = 0) And (stRetDec <> "") Then
+                    If (Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", stRetDec) = 0) And (stRetDec <> "") Then
                         Me.Left = stRetDec
                     End If
                 End If
@@ -59,7 +59,7 @@ Partial Public Class PaymentDetailForm
 
             ' Preview is off only when the saved value is exactly "0". A missing key or any other
             ' value leaves it on.
-            If (CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", stRetDec) = 0) And (stRetDec = "0") Then
+            If (Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", stRetDec) = 0) And (stRetDec = "0") Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
@@ -93,7 +93,7 @@ Partial Public Class PaymentDetailForm
             SetSortCombo(cboKey1, cboKey2, cboKey3)
 
             '事業
-            ComboBoxHelper.FK04_SetCombo_Jigyou(True, ErrMsg, businessCombo)
+            FK04.FK04_SetCombo_Jigyou(True, ErrMsg, businessCombo)
 
             '初期条件
             '   1.支払先別支払明細表
@@ -182,7 +182,7 @@ Partial Public Class PaymentDetailForm
         FK01_WriteOpeLog("終了", "")
 
         '複数サーバーでログイン対応
-        Call AppContext.FK01_WriteUnyoInfo("LS04", gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, ErrMsg, True, True, "", "", "", "")
+        Call FK01.FK01_WriteUnyoInfo("LS04", gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, ErrMsg, True, True, "", "", "", "")
 
         ' The grid is only visible after a search. Before that there are no column widths to save.
         If (spdMain.Visible = True) Then

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class PaymentDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtSihskCd As Ctl_GcCdBox
     Friend WithEvents cboJigyou As Ctl_GcColorCombo
@@ -48,7 +48,7 @@ Partial Public Class PaymentDetailForm
             End If
 
             'ログ出力
-            AppContext.FK01_WriteOpeLog("集計", cboJoken.Text _
+            FK01.FK01_WriteOpeLog("集計", cboJoken.Text _
                                            & ", 支払日:  " _
                                            & txtDenYmdFr.Text _
                                            & " ～ " _
@@ -57,7 +57,7 @@ Partial Public Class PaymentDetailForm
                                            & txtSihskCd.Text)
 
             'フォーム作
-            m_frmSyori = New ProgressForm(Me, True, {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
             spdMain.Visible = False
             spdMain.ActiveSheet.RowCount = 0
@@ -138,7 +138,7 @@ Partial Public Class PaymentDetailForm
 
             ' On success the progress form is closed and cleared here, so Finally skips
             ' closing it.
-            AppContext.FK01_FncToTopGamen(Me.Handle, aymsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, aymsg)
             m_frmSyori.Close()
             m_frmSyori = Nothing
 
@@ -160,7 +160,7 @@ Partial Public Class PaymentDetailForm
         Finally
             Try
                 If Not m_frmSyori Is Nothing Then
-                    AppContext.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -309,7 +309,7 @@ Partial Public Class PaymentDetailForm
                 If m_Joken.ColNm_KeyRm(i) = "" Then
                     m_keyNm(i) = ""
                 ElseIf m_Joken.ColNm_KeyIsDate(i) = True Then
-                    m_keyNm(i) = CommonDateFormat.Com06_DayFmt(CommonDateFormat.Com06_99toDD(CStr(PI_Row(m_Joken.ColNm_KeyRm(i)))))
+                    m_keyNm(i) = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_Row(m_Joken.ColNm_KeyRm(i)))))
                 Else
                     m_keyNm(i) = CStr(PI_Row(m_Joken.ColNm_KeyRm(i)))
                 End If
@@ -516,7 +516,7 @@ Partial Public Class PaymentDetailForm
                     End Select
                     Select Case CellDef.format
                         Case PaymentDetailModule.enmOutFormat.day
-                            _tableSheet.Cells(RowIdx, ColIdx).Text = CommonDateFormat.Com06_DayFmt(CommonDateFormat.Com06_99toDD(CStr(PI_row(CellDef.fieldNm))))
+                            _tableSheet.Cells(RowIdx, ColIdx).Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(CellDef.fieldNm))))
                         Case Else
                             _tableSheet.Cells(RowIdx, ColIdx).Value = PI_row(CellDef.fieldNm)
                     End Select
@@ -543,8 +543,8 @@ Partial Public Class PaymentDetailForm
             ' unshaded. RowCount > LineCount keeps lastRow - 1 valid.
             If (_tableSheet.RowCount > m_Joken.LineCount) _
                 AndAlso (_tableSheet.Cells(lastRow - 1, 0).Text <> "") _
-                AndAlso (_tableSheet.Cells(lastRow - 1, 1).BackColor <> AppContext.gcolorLightBlue) Then
-                _tableSheet.Cells(lastRow, 1, _tableSheet.RowCount - 1, _tableSheet.ColumnCount - 1).BackColor = AppContext.gcolorLightBlue
+                AndAlso (_tableSheet.Cells(lastRow - 1, 1).BackColor <> FK01.gcolorLightBlue) Then
+                _tableSheet.Cells(lastRow, 1, _tableSheet.RowCount - 1, _tableSheet.ColumnCount - 1).BackColor = FK01.gcolorLightBlue
             End If
 
             ' Written on every line of the record, so the next record's shading test finds it
@@ -637,8 +637,8 @@ Partial Public Class PaymentDetailForm
                     _tableSheet.Cells(lastRow, 0, _tableSheet.RowCount - 1, _tableSheet.ColumnCount - 1).BackColor = Color.Lavender
                 Case Else
                     'スタイル適用
-                    _tableSheet.Cells(lastRow, 0, _tableSheet.RowCount - 1, _tableSheet.ColumnCount - 1).BackColor = AppContext.gcolorGokeiBack
-                    _tableSheet.Cells(lastRow, 0, _tableSheet.RowCount - 1, _tableSheet.ColumnCount - 1).ForeColor = AppContext.gcolorGokeiFore
+                    _tableSheet.Cells(lastRow, 0, _tableSheet.RowCount - 1, _tableSheet.ColumnCount - 1).BackColor = FK01.gcolorGokeiBack
+                    _tableSheet.Cells(lastRow, 0, _tableSheet.RowCount - 1, _tableSheet.ColumnCount - 1).ForeColor = FK01.gcolorGokeiFore
             End Select
 
             AddRowHyo_Kei = 0

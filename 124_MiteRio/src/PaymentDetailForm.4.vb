@@ -4,7 +4,7 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 
 Partial Public Class PaymentDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
 
@@ -513,7 +513,7 @@ Partial Public Class PaymentDetailForm
                                   ) As Integer
         Const THIS_PROCEDURE_NAME As String = "ReadPgHandle"
 
-        Dim nRecCount As CommonDefinitions.Com01Err
+        Dim nRecCount As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim nRetc As Integer = -255
@@ -549,7 +549,7 @@ Partial Public Class PaymentDetailForm
                 '検索失敗
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 GoTo THIS_PROC_EXIT
-            ElseIf nRecCount = CommonDefinitions.Com01Err.Inv Then
+            ElseIf nRecCount = Com01Def.Com01Err.Inv Then
                 '検索成功;該当プログラムは起動中ではない
                 nRetc = 15
                 GoTo THIS_PROC_EXIT
@@ -621,7 +621,7 @@ THIS_PROC_EXIT:
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
 
             '処理中画面
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             '抽出条件
@@ -727,7 +727,7 @@ THIS_PROC_EXIT:
             Dim bWanPrinter As Boolean = False
             Dim strAltPrinter As String = ""
             ' The last printer used is read from the ini section named after this form.
-            CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strZenkaiPrinter)
+            Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strZenkaiPrinter)
 
             Dim strPrinterName As String = ""
             ' An empty result means the previous printer can't be used, so the alternate is tried.

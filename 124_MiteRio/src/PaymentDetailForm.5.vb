@@ -1,6 +1,6 @@
 Imports System.Text
 Partial Public Class PaymentDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' --------------------------------------------
     ''' <summary>
@@ -29,7 +29,7 @@ Partial Public Class PaymentDetailForm
             m_prtJoken.Length = 0
             ' The screen version puts the conditions on two lines with the keys joined by "、". The
             ' PrintCommon version keeps everything on one line.
-            m_prtJoken.AppendLine("支払日: " & CommonDateFormat.Com06_DayFmt(m_Joken.DenYmdFr) & "～" & CommonDateFormat.Com06_DayFmt(m_Joken.DenYmdTo) & " ")
+            m_prtJoken.AppendLine("支払日: " & Com06.Com06_DayFmt(m_Joken.DenYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.DenYmdTo) & " ")
 
             Dim prtKoumoku As String = ""
             If Trim(m_Joken.Key(1)) <> "" Then
@@ -99,7 +99,7 @@ Partial Public Class PaymentDetailForm
 
             'プリントＪＯＢ登録（条件印字情報）
             m_prtJoken.Length = 0
-            m_prtJoken.Append("支払日: " & CommonDateFormat.Com06_DayFmt(m_Joken.DenYmdFr) & "～" & CommonDateFormat.Com06_DayFmt(m_Joken.DenYmdTo) & " ")
+            m_prtJoken.Append("支払日: " & Com06.Com06_DayFmt(m_Joken.DenYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.DenYmdTo) & " ")
             If Trim(m_Joken.Key(1)) <> "" Then
                 m_prtJoken.Append(m_Joken.Key(1) & "順" & " ")
             End If
@@ -111,7 +111,7 @@ Partial Public Class PaymentDetailForm
             End If
 
             '処理中メッセージ
-            m_frmSyori = New ProgressForm(Me, True, "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             ' The bar starts with a placeholder maximum of 1. PrintDataHyo resets it to the row
             ' count once the table is known.
             m_frmSyori.SetBarValue(1, 0, 0)
@@ -461,7 +461,7 @@ Partial Public Class PaymentDetailForm
                             Case PaymentDetailModule.enmOutFormat.day
                                 ' Date fields are stored in a coded form and converted to a day
                                 ' before formatting.
-                                .Cell("**項目", col, row).Value = CommonDateFormat.Com06_DayFmt(CommonDateFormat.Com06_99toDD(PI_row(cd.fieldNm)))
+                                .Cell("**項目", col, row).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(PI_row(cd.fieldNm)))
                             Case Else
                                 Select Case cd.cellType
                                     Case PaymentDetailModule.enmCellType.LeftTxt, _

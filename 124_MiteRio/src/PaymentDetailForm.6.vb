@@ -5,7 +5,7 @@ Option Infer Off
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class PaymentDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'Xlsx一覧の行数カウンタ 
 
@@ -94,7 +94,7 @@ Partial Public Class PaymentDetailForm
                 '進捗状況表示（件数設定）
                 MDL_LS04_Main.m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
                 'テンプレートセット
-                .FileName = AppContext.gstrXlsDirNm & "\" & MDL_LS04_Main.m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & MDL_LS04_Main.m_ExcelTemplateNm
 
                 .Report.Start(ReportMode.Speed, "支払明細表")
                 .Report.File()
@@ -106,8 +106,8 @@ Partial Public Class PaymentDetailForm
 
                 ' The same header cells are refilled in KaiPageGoukei for every new page, so keep
                 ' the two blocks in sync.
-                .Cell("**会社コード", 0).Value = CStr(AppContext.gstrKaiCd)
-                .Cell("**会社略名", 0).Value = CStr(AppContext.gstrKaiRyk)
+                .Cell("**会社コード", 0).Value = CStr(FK01.gstrKaiCd)
+                .Cell("**会社略名", 0).Value = CStr(FK01.gstrKaiRyk)
                 .Cell("**条件", 0).Value = m_prtJoken.ToString
                 .Cell("**並べ替え１タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(1)
                 .Cell("**並べ替え２タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(2)
@@ -222,8 +222,8 @@ PrintDataIkkatu_ERR:
                 'テーブル項目表示
                 .Page.Repeat(1, MDL_LS04_Main.m_Joken.PageRowCount)
 
-                .Cell("**会社コード", 0).Value = CStr(AppContext.gstrKaiCd)
-                .Cell("**会社略名", 0).Value = CStr(AppContext.gstrKaiRyk)
+                .Cell("**会社コード", 0).Value = CStr(FK01.gstrKaiCd)
+                .Cell("**会社略名", 0).Value = CStr(FK01.gstrKaiRyk)
                 .Cell("**条件", 0).Value = m_prtJoken.ToString
                 .Cell("**並べ替え１タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(1)
                 .Cell("**並べ替え２タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(2)

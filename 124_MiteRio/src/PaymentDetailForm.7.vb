@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports PaymentExportSettings
 
 Partial Public Class PaymentDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Rebuilds the export column list from scratch each time it is called, so columns from an
@@ -150,7 +150,7 @@ Partial Public Class PaymentDetailForm
 
         ''"通貨"
         ''"レート"
-        If gunyGAIKOKU_RIYO = SystemDefinitions.genmKyokaKbn.Ari Then
+        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             '外国利用 有りの場合、有効
 
             ''"通貨"
@@ -214,7 +214,7 @@ Partial Public Class PaymentDetailForm
 
         ''"FB作成区分"
 
-        If gunyMIHARAI_OPTION = SystemDefinitions.genmMiharaiOption.Ari Then
+        If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
             '自社未払利用 有りの場合、有効
 
             type1 = New gtypExpCol
@@ -505,7 +505,7 @@ Partial Public Class PaymentDetailForm
         End If
 
         ''"国内・海外"
-        If gunyGAIKOKU_RIYO = SystemDefinitions.genmKyokaKbn.Ari Then
+        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             '外国利用 有りの場合、有効
 
             ''"国内・海外"

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 Imports System.IO
 
 Partial Public Class PaymentDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents lblSihskRm As System.Windows.Forms.Label
 
@@ -117,7 +117,7 @@ Partial Public Class PaymentDetailForm
         gusrFK12_ColPivt.Add(SpdExpCol)
 
         '' FBデータ時追加 2016.03.24
-        If gunyGAIKOKU_RIYO = SystemDefinitions.genmKyokaKbn.Ari Then
+        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
 
             ' Currency and rate are offered only when the foreign-currency setting is enabled.
             SpdExpCol = New PaymentExportSettings.gtypExpCol
@@ -148,7 +148,7 @@ Partial Public Class PaymentDetailForm
         gusrFK12_ColPivt.Add(SpdExpCol)
         ' Offered only when the unpaid option is enabled. A flag of 1 shows as a filled square and
         ' anything else as an empty string.
-        If gunyMIHARAI_OPTION = SystemDefinitions.genmMiharaiOption.Ari Then
+        If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
             SpdExpCol = New PaymentExportSettings.gtypExpCol
             SpdExpCol.JpnColNm = "FB作成区分"
             SpdExpCol.SqlColNm = "(CASE H.FB_FL WHEN 1 THEN '■' ELSE '' END) AS FB_FL_NM"
@@ -363,7 +363,7 @@ Partial Public Class PaymentDetailForm
 
         ' Reads TK.GAIKOKU_FL: a value of 1 shows as overseas and anything else, NULL included,
         ' shows as domestic.
-        If gunyGAIKOKU_RIYO = SystemDefinitions.genmKyokaKbn.Ari Then
+        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
 
             SpdExpCol = New PaymentExportSettings.gtypExpCol
             SpdExpCol.JpnColNm = "国内・海外"
@@ -468,13 +468,13 @@ Partial Public Class PaymentDetailForm
                             Dim wStr As String = Replace(CType(r.Item(lngColumnNo), String), vbNewLine, " ")
                             Select Case gusrFK12_ColSelect(intFldCnt).XlsDataType
                                 Case PaymentExportSettings.enmExpExcelFormat.xlYmd, PaymentExportSettings.enmExpExcelFormat.xlYm
-                                    s.Cells(y, intFldCnt + 1).Value = CommonDateFormat.Com06_DayFmt(wStr)
+                                    s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(wStr)
 
                                     ''99対応
                                 Case PaymentExportSettings.enmExpExcelFormat.xl99ToDD
                                     ' The value goes through Com06_99toDD before the usual date
                                     ' formatting.
-                                    s.Cells(y, intFldCnt + 1).Value = CommonDateFormat.Com06_DayFmt(CommonDateFormat.Com06_99toDD(wStr))
+                                    s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(wStr))
 
                                 Case Else
                                     s.Cells(y, intFldCnt + 1).Value = wStr

@@ -179,7 +179,7 @@ Module PaymentDetailModule
                     Dim strBuff As String = ""
                     Dim intWidth As Integer
 
-                    Call CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, "支払明細表_" & m_Joken.JokenNm & "_幅", CStr(Hyoji_1.Count), strBuff)
+                    Call Com05.Com05_IniGet(gstrMyPgIniFullPath, "支払明細表_" & m_Joken.JokenNm & "_幅", CStr(Hyoji_1.Count), strBuff)
                     If strBuff <> "" Then
                         Try
                             intWidth = 0
@@ -459,7 +459,7 @@ Module PaymentDetailModule
                     defRec.KeyNm_FieldNm = "DEN_NO"
 				Case "国内/海外"
                     defRec.KeyCd_SQL = "SK.GAIKOKU_FL"
-                    defRec.KeyNm_SQL = "(CASE SK.GAIKOKU_FL WHEN " & CStr(SystemDefinitions.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
+                    defRec.KeyNm_SQL = "(CASE SK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
                     defRec.Sort_SQL = "SK.GAIKOKU_FL"
                     defRec.KeyCd_FieldNm = "GAIKOKU_FL"
                     defRec.KeyNm_FieldNm = "GAIKOKU_FL_NM"
@@ -581,10 +581,10 @@ Module PaymentDetailModule
             Else
                 '* どちらかがNOの場合
                 If .GaikokuFl_Uti Then
-                    sb.AppendLine("SK.GAIKOKU_FL = " & CInt(SystemDefinitions.genmGaikokuFl.Kokunai) & " AND ")
+                    sb.AppendLine("SK.GAIKOKU_FL = " & CInt(FKDef.genmGaikokuFl.Kokunai) & " AND ")
                 Else
                     If .GaikokuFl_Soto Then
-                        sb.AppendLine("SK.GAIKOKU_FL = " & CInt(SystemDefinitions.genmGaikokuFl.Kaigai) & " AND ")
+                        sb.AppendLine("SK.GAIKOKU_FL = " & CInt(FKDef.genmGaikokuFl.Kaigai) & " AND ")
                     End If
                 End If
             End If
@@ -803,7 +803,7 @@ Module PaymentDetailModule
                         CDSql = "RIGHT('         ' + CAST(H.DEN_NO AS varchar), 9)"
                         NMSql = ""
                     Case "国内/海外"
-                        CDSql = "(CASE TK.GAIKOKU_FL WHEN " & CStr(SystemDefinitions.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END)"
+                        CDSql = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END)"
                         NMSql = ""
                     Case "通貨"
                         CDSql = "H.TUKA_CD"
@@ -950,7 +950,7 @@ Module PaymentDetailModule
 
 		Dim intCnt As Integer
 		Dim sb As New StringBuilder
-		Dim ret As CommonDefinitions.Com01Err
+		Dim ret As Com01Def.Com01Err
 		Dim ds As DataSet = Nothing
 		Dim keyList As New List(Of String)
 		Dim NMList As New List(Of String)
@@ -1287,7 +1287,7 @@ Module PaymentDetailModule
 
 					ret = gcnnMain.RunSql(sb.ToString, intCnt)
 
-					If ret = CommonDefinitions.Com01Err.Ok And intCnt <> 1 Then
+					If ret = Com01Def.Com01Err.Ok And intCnt <> 1 Then
 						'****************************
 						'* Insert
 						'****************************
@@ -1312,13 +1312,13 @@ Module PaymentDetailModule
 						sb.AppendLine(")")
 
 						ret = gcnnMain.RunSql(sb.ToString, 0)
-						If ret = CommonDefinitions.Com01Err.Ok Then
+						If ret = Com01Def.Com01Err.Ok Then
 
 						Else
 							PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
 							Exit Function
 						End If
-					ElseIf ret = CommonDefinitions.Com01Err.Ok Then
+					ElseIf ret = Com01Def.Com01Err.Ok Then
 					Else
 						PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
 						Exit Function
@@ -1719,8 +1719,8 @@ Module PaymentDetailModule
                 RET.cellWidth = 70
             Case "支払伝区"
                 RET.fieldNm = "SHADEN_SYU_FL"
-                RET.fieldSQL = "(CASE H.SHADEN_SYU_FL WHEN " & CStr(SystemDefinitions.genmShadenSyuFl.ZenBarai) & " THEN '前払' "
-                RET.fieldSQL &= "WHEN " & CStr(SystemDefinitions.genmShadenSyuFl.Furiage) & " THEN '振替' ELSE '通常' END) AS SHADEN_SYU_FL"
+                RET.fieldSQL = "(CASE H.SHADEN_SYU_FL WHEN " & CStr(FKDef.genmShadenSyuFl.ZenBarai) & " THEN '前払' "
+                RET.fieldSQL &= "WHEN " & CStr(FKDef.genmShadenSyuFl.Furiage) & " THEN '振替' ELSE '通常' END) AS SHADEN_SYU_FL"
                 RET.cellWidth = 54
             Case "支払日"
                 RET.fieldNm = "DEN_YMD"
@@ -1794,7 +1794,7 @@ Module PaymentDetailModule
             Case "口座種別"
                 RET.JpnNm = "種別"
                 RET.fieldSQL = "CASE B.KOZA_CD WHEN '' THEN '' ELSE "
-                RET.fieldSQL &= "(CASE KZ.KOZA_SYU WHEN " & CStr(SystemDefinitions.genmKozaSyu.Futu) & " THEN '普通' ELSE '当座' END) END AS KOZA_SYU_NM"
+                RET.fieldSQL &= "(CASE KZ.KOZA_SYU WHEN " & CStr(FKDef.genmKozaSyu.Futu) & " THEN '普通' ELSE '当座' END) END AS KOZA_SYU_NM"
                 RET.fieldNm = "KOZA_SYU_NM"
                 RET.cellWidth = 60
             Case "支払額"
@@ -1852,13 +1852,13 @@ Module PaymentDetailModule
             Case "FB口座種別"
                 RET.fieldNm = "FB_KOZA_SYU"
                 RET.fieldSQL = "(CASE WHEN ISNULL(SK.FB_KOZA_NO, '')='' THEN '' ELSE "
-                RET.fieldSQL &= " (CASE WHEN ISNULL(SK.FB_KOZA_SYU, " & CStr(SystemDefinitions.genmFBKozaSyu.Futuu) & ")=" & CStr(SystemDefinitions.genmFBKozaSyu.Toza) & " THEN '当座' "
+                RET.fieldSQL &= " (CASE WHEN ISNULL(SK.FB_KOZA_SYU, " & CStr(FKDef.genmFBKozaSyu.Futuu) & ")=" & CStr(FKDef.genmFBKozaSyu.Toza) & " THEN '当座' "
                 RET.fieldSQL &= " ELSE '普通' END) END) AS FB_KOZA_SYU"
                 RET.cellWidth = 90
             Case "自社口座関係"
                 RET.fieldNm = "FB_TAKO_FL"
-                RET.fieldSQL = "(CASE WHEN (SK.FB_TAKO_FL = " & CStr(SystemDefinitions.genmFBTakoFl.Dougyou) & ") THEN '同行同店'"
-                RET.fieldSQL &= " WHEN (SK.FB_TAKO_FL = " & CStr(SystemDefinitions.genmFBTakoFl.Doutyuu) & ") THEN '同行他店' "
+                RET.fieldSQL = "(CASE WHEN (SK.FB_TAKO_FL = " & CStr(FKDef.genmFBTakoFl.Dougyou) & ") THEN '同行同店'"
+                RET.fieldSQL &= " WHEN (SK.FB_TAKO_FL = " & CStr(FKDef.genmFBTakoFl.Doutyuu) & ") THEN '同行他店' "
                 RET.fieldSQL &= " ELSE '他行' END) AS FB_TAKO_FL"
                 RET.cellWidth = 110
             Case "通貨"
@@ -1876,7 +1876,7 @@ Module PaymentDetailModule
                 RET.cellWidth = 150
             Case "国内/海外"
                 RET.fieldNm = "GAIKOKU_FL_NM"
-                RET.fieldSQL = "(CASE TK.GAIKOKU_FL WHEN " & CStr(SystemDefinitions.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
+                RET.fieldSQL = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
                 RET.cellWidth = 90
 
             Case "FB作成区分"
@@ -1913,7 +1913,7 @@ Module PaymentDetailModule
                         .Key(3) = ""
                         .LineCount = 1
 
-                        If gunyKNSK_INIT_JIGYOU = SystemDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
 
@@ -1945,7 +1945,7 @@ Module PaymentDetailModule
                         .Key(3) = "支払日"
                         .LineCount = 1
 
-                        If gunyKNSK_INIT_JIGYOU = SystemDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
 
@@ -1975,7 +1975,7 @@ Module PaymentDetailModule
                         .Key(2) = "伝票No"
                         .Key(3) = ""
 
-                        If gunyKNSK_INIT_JIGYOU = SystemDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
 
@@ -1992,7 +1992,7 @@ Module PaymentDetailModule
                         .Key(2) = "支払日"
                         .Key(3) = ""
 
-                        If gunyKNSK_INIT_JIGYOU = SystemDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
 
@@ -2041,7 +2041,7 @@ Module PaymentDetailModule
                     .AddList("伝区", "伝区")
                     .AddList("伝票No", "伝票No")
 
-                    If gunyGAIKOKU_RIYO = SystemDefinitions.genmKyokaKbn.Ari Then
+                    If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                         .AddList("国内/海外", "国内/海外")
                         .AddList("通貨", "通貨")
                     End If

@@ -158,13 +158,13 @@ Public Module PaymentSlipSearch
 
             wkDs = New DataSet
 
-            Dim wkErr As CommonDefinitions.Com01Err
+            Dim wkErr As Com01Def.Com01Err
             wkErr = gcnnMain.ExecuteAdapter(wkSql, wkDs, "")
 
-            If (wkErr <> CommonDefinitions.Com01Err.Nml) Then
+            If (wkErr <> Com01Def.Com01Err.Ok) Then
                 ' Inv is treated as no matching data and returns 15 with an empty message. Any
                 ' other error returns -255 with a message.
-                If (wkErr = CommonDefinitions.Com01Err.Inv) Then
+                If (wkErr = Com01Def.Com01Err.Inv) Then
                     '該当データなし
                     wkRet = 15
                     Exit Try

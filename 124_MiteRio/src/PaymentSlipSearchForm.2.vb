@@ -125,17 +125,17 @@ Partial Public Class PaymentSlipSearchForm
             '== コンボセットにする ==
 
             '事業コンボセット
-            If ComboBoxHelper.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then
+            If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then
                 Exit Try
             End If
 
             '伝区コンボセット
-            If ComboBoxHelper.FK04_SetCombo_Denku_2(True, "3", "", PO_ErrMsg, cboDenku) < 0 Then
+            If FK04.FK04_SetCombo_Denku_2(True, "3", "", PO_ErrMsg, cboDenku) < 0 Then
                 Exit Try
             End If
 
             '口座コンボセット
-            If ComboBoxHelper.FK04_SetCombo_Koza(True, PO_ErrMsg, cboKoza) < 0 Then
+            If FK04.FK04_SetCombo_Koza(True, PO_ErrMsg, cboKoza) < 0 Then
                 Exit Try
             End If
 
@@ -223,7 +223,7 @@ Partial Public Class PaymentSlipSearchForm
             Call DispJoken2(m_IsDispJoken2)
 
             '== 位置復元 ==
-            If CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sValue) = 0 AndAlso
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sValue) = 0 AndAlso
             IsNumeric(sValue) Then
                 Select Case CInt(sValue)
                     Case FormWindowState.Minimized
@@ -233,22 +233,22 @@ Partial Public Class PaymentSlipSearchForm
                     Case Else
                         ' Each bound is applied on its own. A missing or non-numeric key leaves
                         ' that bound at its designer value.
-                        If CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sValue) = 0 AndAlso
+                        If Com05.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sValue) = 0 AndAlso
                             IsNumeric(sValue) Then
                             Me.Left = CInt(sValue)
                         End If
 
-                        If CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sValue) = 0 AndAlso
+                        If Com05.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sValue) = 0 AndAlso
                             IsNumeric(sValue) Then
                             Me.Top = CInt(sValue)
                         End If
 
-                        If CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sValue) = 0 AndAlso
+                        If Com05.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sValue) = 0 AndAlso
                             IsNumeric(sValue) Then
                             Me.Width = CInt(sValue)
                         End If
 
-                        If CommonFileChecks.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sValue) = 0 AndAlso
+                        If Com05.Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sValue) = 0 AndAlso
                             IsNumeric(sValue) Then
                             Me.Height = CInt(sValue)
                         End If
@@ -260,7 +260,7 @@ Partial Public Class PaymentSlipSearchForm
 
             ' The search runs on opening only when the initial search setting is Ari. Otherwise
             ' the grid stays empty and Select stays disabled.
-            If gunyDENPYO_KENSAKU_INIT_ON = SystemDefinitions.genmKyokaKbn.Ari Then
+            If gunyDENPYO_KENSAKU_INIT_ON = FKDef.genmKyokaKbn.Ari Then
                 Call SearchData(False)
             End If
 
@@ -273,7 +273,7 @@ Partial Public Class PaymentSlipSearchForm
                 Call SearchData(True)
 
             Else
-                If gunyDENPYO_KENSAKU_INIT_ON = SystemDefinitions.genmKyokaKbn.Ari Then
+                If gunyDENPYO_KENSAKU_INIT_ON = FKDef.genmKyokaKbn.Ari Then
                     Call SearchData(False)
                 End If
             End If
@@ -403,11 +403,11 @@ Partial Public Class PaymentSlipSearchForm
                 ' WindowState is saved as its integer value and read back by the Select Case in
                 ' Load. There, Minimized is not restored but relocated, and Maximized ignores the
                 ' saved bounds.
-                Call CommonFileChecks.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", CStr(CInt(Me.WindowState)))
-                Call CommonFileChecks.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", CStr(Me.Left))
-                Call CommonFileChecks.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", CStr(Me.Top))
-                Call CommonFileChecks.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", CStr(Me.Width))
-                Call CommonFileChecks.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", CStr(Me.Height))
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", CStr(CInt(Me.WindowState)))
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", CStr(Me.Left))
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", CStr(Me.Top))
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", CStr(Me.Width))
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", CStr(Me.Height))
             End If
 
         Catch ex As Exception

@@ -28,7 +28,7 @@ Partial Public Class PaymentSlipSearchForm
             ' successfully, is numeric, and is at least 5. Otherwise the designer width stays. The
             ' key suffix is the enum member name for the column index, or the bare number when the
             ' enum has no member for it.
-            If (Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(ii, PaymentSlipSearch.colIdx_FK03Sha).ToString, sTemp) = CommonDefinitions.Com01Err.Ok) _
+            If (Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(ii, PaymentSlipSearch.colIdx_FK03Sha).ToString, sTemp) = Com01Def.Com01Err.Ok) _
               AndAlso IsNumeric(sTemp) AndAlso (CInt(sTemp) >= 5) Then
               .Columns(ii).Width = CInt(sTemp)
             End If
@@ -151,7 +151,7 @@ Partial Public Class PaymentSlipSearchForm
       End If
 
       '----------------------------------------<<事業>>-+
-      If gunyKNSK_INIT_JIGYOU = SystemDefinitions.genmKnskInitJigyou.LoginJigyou Then
+      If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
         FK04_GetComboSelectIndex(cboJigyou, gstrInpJigyou, True, 0, 0)
       Else
         cboJigyou.SelectedIndex = 0
@@ -235,7 +235,7 @@ Partial Public Class PaymentSlipSearchForm
     '               ※Controlの表示／非表示にVisible Property を利用しない場合、Visible 内の
     '                 処理は見直し必要。
     '-------------------------------------------------------------------------------
-    ShrinkJoken2Panel = CInt(CommonDefinitions.Com01Err.Err)
+    ShrinkJoken2Panel = CInt(Com01Def.Com01Err.Err)
     PO_ErrMsg = ""
 
     Dim objCtl As Control = New Control
@@ -289,7 +289,7 @@ Partial Public Class PaymentSlipSearchForm
       'Panelごとグループヘッダーの高さ調整
       m_nGrpJoken2Height_Disp = nMaxYofSubContrlsBottomLine + 24
       '------------------------------------------------------------------------------------------<<<
-      ShrinkJoken2Panel = CInt(CommonDefinitions.Com01Err.Ok)
+      ShrinkJoken2Panel = CInt(Com01Def.Com01Err.Ok)
 
     Catch ex As Exception
       Dim objStackTrace As New StackTrace
@@ -317,7 +317,7 @@ Partial Public Class PaymentSlipSearchForm
     '   備考：
     '-------------------------------------------------------------------------------
 
-    ErrCheck_Joken = CInt(CommonDefinitions.Com01Err.Err)
+    ErrCheck_Joken = CInt(Com01Def.Com01Err.Err)
 
     Try
       PO_FocusCtl = Nothing
@@ -416,7 +416,7 @@ Partial Public Class PaymentSlipSearchForm
         End If
 
       End With
-      ErrCheck_Joken = CInt(CommonDefinitions.Com01Err.Ok)
+      ErrCheck_Joken = CInt(Com01Def.Com01Err.Ok)
 
     Catch ex As Exception
       Dim objStackTrace As New StackTrace
@@ -453,14 +453,14 @@ Partial Public Class PaymentSlipSearchForm
       '---------------------------------------------< 再表示処理の場合は抽出条件のEditCheckスキップ -->-+
       If m_RefreshOnly_On_Knsk = False Then
         '----------------------------------------------------------------------<< Check Joken >>-+
-        If ErrCheck_Joken(objFocusCtlAfter, sErrMsg) <> CommonDefinitions.Com01Err.Ok Then
+        If ErrCheck_Joken(objFocusCtlAfter, sErrMsg) <> Com01Def.Com01Err.Ok Then
           ' Exit Sub still runs the Finally below, which re-enables the form, shows sErrMsg and
           ' focuses the failing control.
           Exit Sub
         End If
 
         '--------------------------------------------------------------------------------------<<
-        If PaymentSlipSearch.MakeSqlRead_FK03Sha(m_sSql, sErrMsg) <> CommonDefinitions.Com01Err.Ok Then
+        If PaymentSlipSearch.MakeSqlRead_FK03Sha(m_sSql, sErrMsg) <> Com01Def.Com01Err.Ok Then
           Exit Sub
         End If
 
@@ -702,7 +702,7 @@ Partial Public Class PaymentSlipSearchForm
 
       '-----------------------------------------------------------------<< ２重起動チェック >>-+
       nRet = CheckHyojiPG(C_SHADSP_PGID, "支払参照", "詳細表示", sErrMsg)
-      If nRet <> CommonDefinitions.Com01Err.Ok Then
+      If nRet <> Com01Def.Com01Err.Ok Then
         Exit Try
       End If
 
@@ -788,20 +788,20 @@ Partial Public Class PaymentSlipSearchForm
 
     Try
       'エラー
-      e.Result = CommonDefinitions.Com01Err.Err
+      e.Result = Com01Def.Com01Err.Err
 
       '特に必要ではないかと思うが初期化
       m_sBgErrMsg = ""
 
       '---------------------------------------------------------------<< ExecuteQuery >>-+
       Select Case gcnnMain.ExecuteAdapter(m_sSql, _dataSet, "")
-        Case CommonDefinitions.Com01Err.Ok
+        Case Com01Def.Com01Err.Ok
           'データあり
-          e.Result = CommonDefinitions.Com01Err.Ok
+          e.Result = Com01Def.Com01Err.Ok
 
-        Case CommonDefinitions.Com01Err.Inv
+        Case Com01Def.Com01Err.Inv
           '対象データ無し
-          e.Result = CommonDefinitions.Com01Err.Inv
+          e.Result = Com01Def.Com01Err.Inv
 
         Case Else
           'データの読込に失敗
@@ -832,7 +832,7 @@ Partial Public Class PaymentSlipSearchForm
 
     Try
       '-----------------------------------------------------------------<< 例外発生チェック >>-+
-      If CInt(e.Result) = CommonDefinitions.Com01Err.Err Then
+      If CInt(e.Result) = Com01Def.Com01Err.Err Then
         'エラー
         If m_sBgErrMsg <> "" Then
           sErrMsg = m_sBgErrMsg

@@ -134,7 +134,7 @@ Partial Public Class PaymentSlipSearchForm
     ''' <remarks></remarks>
     Private Function ReadPgHandle(PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
         Dim iRtn As Integer = -255
-        Dim iFuncRet As CommonDefinitions.Com01Err
+        Dim iFuncRet As Com01Def.Com01Err
         Dim sSql As String
         Dim dsSubSet As DataSet = Nothing
 
@@ -164,7 +164,7 @@ Partial Public Class PaymentSlipSearchForm
             iFuncRet = gcnnMain.ExecuteAdapter(sSql, dsSubSet, "")
             If iFuncRet <> 0 Then
                 ' Inv returns 15 with no message. Other failures keep -255 and set a message.
-                If iFuncRet = CommonDefinitions.Com01Err.Inv Then
+                If iFuncRet = Com01Def.Com01Err.Inv Then
                     iRtn = 15
                 Else
                     PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"

@@ -85,15 +85,15 @@ Module MDL_LU06_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             'イニシャライズ処理
-            AppGlobals.gstrPgID = C_PG_ID
-            Dim iRetCD As Integer = AppGlobals.FK01_Initialize(True, strErrMsg)
+            FK01.gstrPgID = C_PG_ID
+            Dim iRetCD As Integer = FK01.FK01_Initialize(True, strErrMsg)
 
             ' A non-zero code ends startup without the start log entry. Any text left in strErrMsg
             ' is shown by Finally.
             If iRetCD <> 0 Then
                 Exit Try
             End If
-            AppGlobals.FK01_WriteOpeLog("起動", "")
+            FK01.FK01_WriteOpeLog("起動", "")
 
             'フォームの生成
             Using MainForm As New FRM_LU06_001
@@ -124,7 +124,7 @@ Module MDL_LU06_Main
                                 MessageBoxIcon.Exclamation)
             End If
             'アプリケーション終了処理
-            Call AppGlobals.FK01_Finalize()
+            Call FK01.FK01_Finalize()
 
             If bolInstanceMutex = True Then
                 m_mutex.ReleaseMutex()
@@ -188,7 +188,7 @@ Module MDL_LU06_Main
 
         End Sub
 
-        Public Sub CopyItem(ByRef PI_Unyo As AppGlobals.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
 
             TAN_CD = PI_Unyo.TAN_CD
             PGID = PI_Unyo.PGID

@@ -200,7 +200,7 @@ Partial Module OrderCellCatalog
                 Case "型番・規格"
                     ' The heading comes from AppGlobals.gstrKIKAKU_TITLE rather than from the
                     ' label, so the visible title follows that setting.
-                    .JapaneseName = AppGlobals.gstrKIKAKU_TITLE
+                    .JapaneseName = FK01.gstrKIKAKU_TITLE
                     .fieldNm = "KIKAKU"
                     .fieldSQL = "B.KIKAKU"
                     .cellWidth = 84
@@ -360,32 +360,32 @@ Partial Module OrderCellCatalog
                 Case "商品分類１"
                     ' The product class headings take their titles from AppGlobals, one per class.
                     ' The 得意先分類 cases keep the label itself as the heading.
-                    .JapaneseName = AppGlobals.gstrHIN_BNR1
+                    .JapaneseName = FK01.gstrHIN_BNR1
                     .fieldNm = "HIN_BNR_NM1"
                     .fieldSQL = "ISNULL(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1"
                     .cellWidth = 100
                 Case "商品分類２"
-                    .JapaneseName = AppGlobals.gstrHIN_BNR2
+                    .JapaneseName = FK01.gstrHIN_BNR2
                     .fieldNm = "HIN_BNR_NM2"
                     .fieldSQL = "ISNULL(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2"
                     .cellWidth = 100
                 Case "商品分類３"
-                    .JapaneseName = AppGlobals.gstrHIN_BNR3
+                    .JapaneseName = FK01.gstrHIN_BNR3
                     .fieldNm = "HIN_BNR_NM3"
                     .fieldSQL = "ISNULL(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3"
                     .cellWidth = 100
                 Case "商品分類４"
-                    .JapaneseName = AppGlobals.gstrHIN_BNR4
+                    .JapaneseName = FK01.gstrHIN_BNR4
                     .fieldNm = "HIN_BNR_NM4"
                     .fieldSQL = "ISNULL(HNB4.HIN_BNR_NM, '') AS HIN_BNR_NM4"
                     .cellWidth = 100
                 Case "商品分類５"
-                    .JapaneseName = AppGlobals.gstrHIN_BNR5
+                    .JapaneseName = FK01.gstrHIN_BNR5
                     .fieldNm = "HIN_BNR_NM5"
                     .fieldSQL = "ISNULL(HNB5.HIN_BNR_NM, '') AS HIN_BNR_NM5"
                     .cellWidth = 100
                 Case "商品分類６"
-                    .JapaneseName = AppGlobals.gstrHIN_BNR6
+                    .JapaneseName = FK01.gstrHIN_BNR6
                     .fieldNm = "HIN_BNR_NM6"
                     .fieldSQL = "ISNULL(HNB6.HIN_BNR_NM, '') AS HIN_BNR_NM6"
                     .cellWidth = 100

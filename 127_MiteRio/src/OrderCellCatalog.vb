@@ -139,7 +139,7 @@ Partial Module OrderCellCatalog
             ' The condition text is followed directly by this term, so it must end ready for
             ' another condition. Single quotes in the company code are doubled to keep the literal
             ' intact.
-            sbSQL.AppendLine(" H.KAISYA_CD = '" & Replace(AppGlobals.gstrKaiCd, "'", "''") & "' ")
+            sbSQL.AppendLine(" H.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             'ソート順句
             sbSQL.Append("ORDER BY ")
             For lp = 1 To 3
@@ -169,7 +169,7 @@ Partial Module OrderCellCatalog
             sbSQL.AppendLine(", H.JDATA_NO ASC, B.LINE_NO ASC ")
 
             'データ抽出
-            If AppGlobals.gcnnMain.ExecuteAdapter(sbSQL.ToString, PO_ds, "") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, PO_ds, "") < 0 Then
                 PO_ErrMsg = "受注データの読み込みに失敗しました"
                 GoTo PROC_EXIT
             End If
@@ -304,42 +304,42 @@ PROC_EXIT:
 
                     wkDef.KeyCd_FieldNm = "HIN_KM"
                     wkDef.KeyNm_FieldNm = "HIN_KM"
-                Case AppGlobals.gstrHIN_BNR1
+                Case FK01.gstrHIN_BNR1
                     wkDef.KeyCd_SQL = "ISNULL(HNB1.HIN_BNR_CD, ' ') AS HIN_BNR_CD1"
                     wkDef.KeyNm_SQL = "ISNULL(HNB1.HIN_BNR_NM, ' ') AS HIN_BNR_NM1"
                     wkDef.Sort_SQL = "HNB1.HIN_BNR_CD"
 
                     wkDef.KeyCd_FieldNm = "HIN_BNR_CD1"
                     wkDef.KeyNm_FieldNm = "HIN_BNR_NM1"
-                Case AppGlobals.gstrHIN_BNR2
+                Case FK01.gstrHIN_BNR2
                     wkDef.KeyCd_SQL = "ISNULL(HNB2.HIN_BNR_CD, ' ') AS HIN_BNR_CD2"
                     wkDef.KeyNm_SQL = "ISNULL(HNB2.HIN_BNR_NM, ' ') AS HIN_BNR_NM2"
                     wkDef.Sort_SQL = "HNB2.HIN_BNR_CD"
 
                     wkDef.KeyCd_FieldNm = "HIN_BNR_CD2"
                     wkDef.KeyNm_FieldNm = "HIN_BNR_NM2"
-                Case AppGlobals.gstrHIN_BNR3
+                Case FK01.gstrHIN_BNR3
                     wkDef.KeyCd_SQL = "ISNULL(HNB3.HIN_BNR_CD, ' ') AS HIN_BNR_CD3"
                     wkDef.KeyNm_SQL = "ISNULL(HNB3.HIN_BNR_NM, ' ') AS HIN_BNR_NM3"
                     wkDef.Sort_SQL = "HNB3.HIN_BNR_CD"
 
                     wkDef.KeyCd_FieldNm = "HIN_BNR_CD3"
                     wkDef.KeyNm_FieldNm = "HIN_BNR_NM3"
-                Case AppGlobals.gstrHIN_BNR4
+                Case FK01.gstrHIN_BNR4
                     wkDef.KeyCd_SQL = "ISNULL(HNB4.HIN_BNR_CD, ' ') AS HIN_BNR_CD4"
                     wkDef.KeyNm_SQL = "ISNULL(HNB4.HIN_BNR_NM, ' ') AS HIN_BNR_NM4"
                     wkDef.Sort_SQL = "HNB4.HIN_BNR_CD"
 
                     wkDef.KeyCd_FieldNm = "HIN_BNR_CD4"
                     wkDef.KeyNm_FieldNm = "HIN_BNR_NM4"
-                Case AppGlobals.gstrHIN_BNR5
+                Case FK01.gstrHIN_BNR5
                     wkDef.KeyCd_SQL = "ISNULL(HNB5.HIN_BNR_CD, ' ') AS HIN_BNR_CD5"
                     wkDef.KeyNm_SQL = "ISNULL(HNB5.HIN_BNR_NM, ' ') AS HIN_BNR_NM5"
                     wkDef.Sort_SQL = "HNB5.HIN_BNR_CD"
 
                     wkDef.KeyCd_FieldNm = "HIN_BNR_CD5"
                     wkDef.KeyNm_FieldNm = "HIN_BNR_NM5"
-                Case AppGlobals.gstrHIN_BNR6
+                Case FK01.gstrHIN_BNR6
                     wkDef.KeyCd_SQL = "ISNULL(HNB6.HIN_BNR_CD, ' ') AS HIN_BNR_CD6"
                     wkDef.KeyNm_SQL = "ISNULL(HNB6.HIN_BNR_NM, ' ') AS HIN_BNR_NM6"
                     wkDef.Sort_SQL = "HNB6.HIN_BNR_CD"

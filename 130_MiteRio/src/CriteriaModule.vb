@@ -52,8 +52,8 @@ Module CriteriaModule
             BranchOutput = CriteriaModule.JisyaSyuturyoku.Shown      'd_jun09:自社製品出力
             ' Reads AppDatabase settings, so the default follows their values at the time
             ' Initialize runs.
-            If AppDatabase.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
-                SlipBusinessCode = AppDatabase.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                SlipBusinessCode = FK01.gstrInpJigyou
             Else
                 SlipBusinessCode = ""
             End If
@@ -87,8 +87,8 @@ Module CriteriaModule
             TokTanCd = ""              'd_sui03:担当者コード
             'd_sui12:自社製品出力
             BranchOutput = CriteriaModule.JisyaSyuturyoku.Shown
-            If AppDatabase.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
-                SlipBusinessCode = AppDatabase.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                SlipBusinessCode = FK01.gstrInpJigyou
             Else
                 SlipBusinessCode = ""
             End If

@@ -10,7 +10,7 @@ Public Class FRM_LU41_002
         Dim PW_ErrMsg As String = ""
         Try
             'フォームのショートカットキー設定
-            Call ControlDefinitions.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '起動準備
             If InitControl(PW_ErrMsg) < 0 Then

@@ -64,9 +64,9 @@ Module MDL_LU41_Main
                 ''--------------------------------------------------------------------------------
                 '' メインフォーム起動
                 ''--------------------------------------------------------------------------------
-                AppDatabase.gstrPgID = ProgramId
+                FK01.gstrPgID = ProgramId
                 ' Exit Try still runs Finally, which shows Msgtext and releases the mutex.
-                If AppDatabase.FK01_Initialize(True, Msgtext) <> 0 Then
+                If FK01.FK01_Initialize(True, Msgtext) <> 0 Then
                     Exit Try
                 End If
                 Using frmMAIN As New SalesAnalysisForm
@@ -76,7 +76,7 @@ Module MDL_LU41_Main
                         Application.Run(frmMAIN)
                     End If
                 End Using
-                AppDatabase.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is Main, not the method that threw.

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread.Model
 Imports GrapeCity.Win.Editors
 
 Partial Public Class SalesAnalysisForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private m_Chart As List(Of DataVisualization.Charting.Chart) = New List(Of DataVisualization.Charting.Chart)
     Private m_dsSuii As DataSet = New DataSet
@@ -28,7 +28,7 @@ Partial Public Class SalesAnalysisForm
             pnl1.Dock = DockStyle.Fill
 
             ' ウィンドウの左上座標、サイズをiniファイルから取得する
-            If (Com05_IniGet(AppDatabase.gstrMyPgIniFullPath, Me.Name, "WindowState", strTmp) = 0) And strTmp <> "" Then
+            If (Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strTmp) = 0) And strTmp <> "" Then
                 ' WindowState is stored as its integer value. When maximized, the saved size and
                 ' position are not applied, so restoring from maximized falls back to the designer
                 ' bounds.
@@ -40,16 +40,16 @@ Partial Public Class SalesAnalysisForm
                     If strTmp = CStr(CInt(FormWindowState.Minimized)) Then
                     Else
                         ' ウィンドウの左上座標、サイズをiniファイルから取得する
-                        If (Com05_IniGet(AppDatabase.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTmp) = 0) And strTmp <> "" Then
+                        If (Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strTmp) = 0) And strTmp <> "" Then
                             Me.Width = CInt(strTmp)
                         End If
-                        If (Com05_IniGet(AppDatabase.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTmp) = 0) And strTmp <> "" Then
+                        If (Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strTmp) = 0) And strTmp <> "" Then
                             Me.Height = CInt(strTmp)
                         End If
-                        If (Com05_IniGet(AppDatabase.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTmp) = 0) And strTmp <> "" Then
+                        If (Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strTmp) = 0) And strTmp <> "" Then
                             Me.Top = CInt(strTmp)
                         End If
-                        If (Com05_IniGet(AppDatabase.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTmp) = 0) And strTmp <> "" Then
+                        If (Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strTmp) = 0) And strTmp <> "" Then
                             Me.Left = CInt(strTmp)
                         End If
                     End If
@@ -57,7 +57,7 @@ Partial Public Class SalesAnalysisForm
             End If
 
             'EXCELテンプレート名
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppDatabase.gstrPgID & "_" & AppDatabase.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' 印刷条件を初期化する
             m_Joken.Initialize()
@@ -80,7 +80,7 @@ Partial Public Class SalesAnalysisForm
             m_tabPageManager = New TabPageManager(Me.tabMain)
 
             Dim strKessanYmd As String = ""
-            Dim typHanbInfo As AppDatabase.gtypHanbInfo = New AppDatabase.gtypHanbInfo
+            Dim typHanbInfo As FK01.gtypHanbInfo = New FK01.gtypHanbInfo
             Dim ds As DataSet = New DataSet
 
             ' Exit Sub inside Try still runs Finally, which shows any message the call left in
@@ -185,7 +185,7 @@ Partial Public Class SalesAnalysisForm
             If (FK01_UpdateActivePG(gstrPgID, Me.Handle, strMsg) < 0) Then Exit Sub
 
             ' ショートカットキーの定義処理
-            Call ControlDefinitions.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' 画面の初期化処理
             Me.SubChangeMode(MyMode.Init)

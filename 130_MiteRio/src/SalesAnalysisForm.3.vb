@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.Model
 
 
 Partial Public Class SalesAnalysisForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
 #End Region
@@ -25,7 +25,7 @@ Partial Public Class SalesAnalysisForm
     ''' <remarks></remarks>
     Private Sub FRM_LU41_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' While a dropdown is open, Enter and F1 are left to that control.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
 
         Dim SendKeys As String
 
@@ -126,7 +126,7 @@ Partial Public Class SalesAnalysisForm
             If retXX <> 0 Then Exit Try
 
             ' Volume cells use the configured number of decimal places; currency cells show none.
-            retXX = SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, AppDatabase.gKetaSUR_SYOSU_DISP, -99999999999999.0#, 99999999999999.0#, True, WW_ERRMSG, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.No)
+            retXX = SpdComm.AddNamedStyle_Currency(spdMain, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -99999999999999.0#, 99999999999999.0#, True, WW_ERRMSG, True, True, True, CellHorizontalAlignment.Right, CellVerticalAlignment.Center, LeadingZero.No)
             If retXX <> 0 Then Exit Try
 
             ' ***** 終了処理
@@ -213,7 +213,7 @@ Partial Public Class SalesAnalysisForm
             If FncErrCheck() < 0 Then Exit Sub
 
             'OPE_LOG出力
-            AppDatabase.FK01_WriteOpeLog("集計", cboTyohyo.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & ", 集計対象: " & cboSyukei.Text)
+            FK01.FK01_WriteOpeLog("集計", cboTyohyo.Text & ", 期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text & ", 集計対象: " & cboSyukei.Text)
 
             ' The grid is shown again only after the data is displayed. A failure leaves it
             ' hidden, and the Finally block then switches to Init mode.
@@ -268,7 +268,7 @@ Partial Public Class SalesAnalysisForm
                 ' sets it to Nothing.
                 If m_frmSyori Is Nothing = False Then
 
-                    AppDatabase.FK01_FncToTopGamen(MyBase.Handle, "")
+                    FK01.FK01_FncToTopGamen(MyBase.Handle, "")
 
                     ' ***** 処理中画面を閉じる
                     m_frmSyori.Close()
@@ -347,7 +347,7 @@ Partial Public Class SalesAnalysisForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)
             spdMain.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            AppDatabase.FK01_FncToTopGamen(MyBase.Handle, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(MyBase.Handle, PO_ErrMsg)
 
             ' ***** 処理中画面閉じる
             m_frmSyori.Close()
@@ -412,7 +412,7 @@ Partial Public Class SalesAnalysisForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)
             spdMain.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            AppDatabase.FK01_FncToTopGamen(MyBase.Handle, PO_ErrMsg)
+            FK01.FK01_FncToTopGamen(MyBase.Handle, PO_ErrMsg)
 
             ' ***** 処理中画面閉じる
             m_frmSyori.Close()

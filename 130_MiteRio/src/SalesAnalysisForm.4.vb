@@ -5,7 +5,7 @@ Imports System.Data.SqlClient
 Imports FncKyo = AppDatabase
 
 Partial Public Class SalesAnalysisForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '画面モード
 
@@ -440,7 +440,7 @@ Partial Public Class SalesAnalysisForm
 
         ' While a drop-down is open, Enter is left to the control. Otherwise Enter moves focus to
         ' the next control, and Handled stops the default key handling.
-        If Not ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             If e.KeyCode = Keys.Enter Then
                 Select Case Me.ActiveControl.Name
                     Case "txtKikanTo", "txtKikanFr"
@@ -495,7 +495,7 @@ Partial Public Class SalesAnalysisForm
 
             ' A non-zero result means the template is missing. The export stops before any dialog
             ' opens, and the path is shown in the message.
-            If FileUtility.Com05_CheckFileExist(strXlsFullPath, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(strXlsFullPath, False) <> 0 Then
                 strMsg = "デザインファイルがありません" & vbCrLf & _
                          "(" & strXlsFullPath & ")"
                 Exit Sub
@@ -554,10 +554,10 @@ Partial Public Class SalesAnalysisForm
             ' The directory of the last saved path, kept under this form's name in the INI file,
             ' becomes the start folder. The temp folder is used when the read fails, the value is
             ' empty, or the path cannot be split.
-            If FileUtility.Com05_IniGet(FncKyo.gstrMyPgIniFullPath, Me.Name, "XlsPath", _
+            If Com05.Com05_IniGet(FncKyo.gstrMyPgIniFullPath, Me.Name, "XlsPath", _
                             strIniPath) = 0 And strIniPath <> "" Then
 
-                If FileUtility.Com05_PathSeparate(strIniPath, strIniDir, strIniFile) < 0 Then
+                If Com05.Com05_PathSeparate(strIniPath, strIniDir, strIniFile) < 0 Then
                     strIniDir = FncKyo.gstrMyTmpDirNm
                 End If
             Else
@@ -577,7 +577,7 @@ Partial Public Class SalesAnalysisForm
             strExcelFullPath = sfd.FileName
             ' The chosen path is saved before the old file is deleted or the workbook is built, so
             ' it is remembered even if the export fails.
-            FileUtility.Com05_IniSet(FncKyo.gstrMyPgIniFullPath, Me.Name, "XlsPath", strExcelFullPath)
+            Com05.Com05_IniSet(FncKyo.gstrMyPgIniFullPath, Me.Name, "XlsPath", strExcelFullPath)
 
             '既存ファイル削除
             Try

@@ -1,5 +1,5 @@
 Partial Public Class SalesAnalysisForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "関数　推移表===================================================================================="
     ''' <summary>

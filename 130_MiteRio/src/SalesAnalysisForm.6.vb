@@ -8,7 +8,7 @@ Imports System.IO
 
 
 Partial Public Class SalesAnalysisForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------
     '　順位表 グラフ出力

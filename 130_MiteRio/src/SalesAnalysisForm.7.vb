@@ -4,7 +4,7 @@ Imports OfficeOpenXml
 Imports OfficeOpenXml.Style
 
 Partial Public Class SalesAnalysisForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private Enum MyMode As Integer
         InitErr
@@ -696,7 +696,7 @@ CheckRet:
                     radUri.Checked = True
                 End If
                 radSur.Enabled = False
-                radSur.BackColor = ControlDefinitions.lockedBackColor
+                radSur.BackColor = CtlDef.lockedBackColor
             End If
         End If
     End Sub

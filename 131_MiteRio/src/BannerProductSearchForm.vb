@@ -15,7 +15,7 @@ Partial Public Class BannerProductSearchForm
 
         Try
 
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             With m_joken
                 txtJyuNoFr.Text = .JyuNoFr
@@ -245,23 +245,23 @@ Partial Public Class BannerProductSearchForm
             End With
 
             ' ラベル名称 設定
-            lblTokskKbnNm1.Text = AppHelper.gstrTOKSK_KBN1
-            lblTokskKbnNm2.Text = AppHelper.gstrTOKSK_KBN2
-            lblTokskKbnNm3.Text = AppHelper.gstrTOKSK_KBN3
-            lblTokskKbnNm4.Text = AppHelper.gstrTOKSK_KBN4
-            lblTokskKbnNm5.Text = AppHelper.gstrTOKSK_KBN5
+            lblTokskKbnNm1.Text = FK01.gstrTOKSK_KBN1
+            lblTokskKbnNm2.Text = FK01.gstrTOKSK_KBN2
+            lblTokskKbnNm3.Text = FK01.gstrTOKSK_KBN3
+            lblTokskKbnNm4.Text = FK01.gstrTOKSK_KBN4
+            lblTokskKbnNm5.Text = FK01.gstrTOKSK_KBN5
 
-            lblSirskKbnNm1.Text = AppHelper.gstrSIRSK_KBN1
-            lblSirskKbnNm2.Text = AppHelper.gstrSIRSK_KBN2
-            lblSirskKbnNm3.Text = AppHelper.gstrSIRSK_KBN3
-            lblSirskKbnNm4.Text = AppHelper.gstrSIRSK_KBN4
-            lblSirskKbnNm5.Text = AppHelper.gstrSIRSK_KBN5
+            lblSirskKbnNm1.Text = FK01.gstrSIRSK_KBN1
+            lblSirskKbnNm2.Text = FK01.gstrSIRSK_KBN2
+            lblSirskKbnNm3.Text = FK01.gstrSIRSK_KBN3
+            lblSirskKbnNm4.Text = FK01.gstrSIRSK_KBN4
+            lblSirskKbnNm5.Text = FK01.gstrSIRSK_KBN5
 
-            lblHinKbnNm1.Text = AppHelper.gstrHIN_KBN1
-            lblHinKbnNm2.Text = AppHelper.gstrHIN_KBN2
-            lblHinKbnNm3.Text = AppHelper.gstrHIN_KBN3
-            lblHinKbnNm4.Text = AppHelper.gstrHIN_KBN4
-            lblHinKbnNm5.Text = AppHelper.gstrHIN_KBN5
+            lblHinKbnNm1.Text = FK01.gstrHIN_KBN1
+            lblHinKbnNm2.Text = FK01.gstrHIN_KBN2
+            lblHinKbnNm3.Text = FK01.gstrHIN_KBN3
+            lblHinKbnNm4.Text = FK01.gstrHIN_KBN4
+            lblHinKbnNm5.Text = FK01.gstrHIN_KBN5
 
             ' フォーカスの設定
             Me.ActiveControl = txtJyuNoFr

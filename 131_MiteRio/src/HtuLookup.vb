@@ -151,7 +151,7 @@ Public Module HtuLookup
         '戻り値
         GetDenpyoLstWithLog = -255
 
-        Dim di As CommonDefinitions.Com01Err
+        Dim di As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
         Dim dt As DataTable
@@ -198,9 +198,9 @@ Public Module HtuLookup
             ' When the result is Com01Err.Inv, the method returns 15 with an empty list and no
             ' message. Any other nonzero result is reported as an error with -255. The Finally
             ' block still disposes ds on the early Return.
-            di = AppHelper.gcnnMain.ExecuteAdapter(strSql, ds, "")
+            di = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
             If di <> 0 Then
-                If di = CommonDefinitions.Com01Err.Inv Then
+                If di = Com01Def.Com01Err.Inv Then
                     '処理なし
                     Return 15
                 Else
@@ -324,7 +324,7 @@ Public Module HtuLookup
                 '　必要に応じてBDもJOINしている
                 'XXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXXX
                 If m_JokenFk03Htu.topN Then
-                    sb.AppendLine("SELECT TOP " & CStr(AppHelper.gunyDEN_SEARCH_TOP) & " HIT.*  ")
+                    sb.AppendLine("SELECT TOP " & CStr(FK01.gunyDEN_SEARCH_TOP) & " HIT.*  ")
                 Else
                     sb.AppendLine("SELECT HIT.*  ")
                 End If
@@ -389,7 +389,7 @@ Public Module HtuLookup
                 If iTarget <> 0 Then
                     ' Only log rows with this LOG_FL value are read. Other log kinds never appear
                     ' in the result.
-                    sb.AppendLine(" HH.LOG_FL = " & SlipDefinitions.genmLogKbn.FK_Htu01_Koushin & " AND ")
+                    sb.AppendLine(" HH.LOG_FL = " & FKDef.genmLogKbn.FK_Htu01_Koushin & " AND ")
                 End If
 
                 If m_JokenFk03Htu.IsNeedBdJoin Then
@@ -594,7 +594,7 @@ Public Module HtuLookup
                 sb.Length = 0
                 ' The outer TOP caps the combined current and history rows again after each part
                 ' was capped on its own.
-                sb.AppendLine("SELECT " & If(m_JokenFk03Htu.topN, "TOP " & CStr(AppHelper.gunyDEN_SEARCH_TOP) & " ", ""))
+                sb.AppendLine("SELECT " & If(m_JokenFk03Htu.topN, "TOP " & CStr(FK01.gunyDEN_SEARCH_TOP) & " ", ""))
                 sb.AppendLine(" HHA.* ")
                 sb.AppendLine("FROM ")
                 sb.AppendLine(" (")
@@ -713,12 +713,12 @@ Public Module HtuLookup
         PO_Struct.KENMEI = CStr(PI_dr("KENMEI")).Trim
         PO_Struct.CHOKUSO_NM1 = CStr(PI_dr("CHOKUSO_NM1")).Trim
         PO_Struct.CHOKUSO_NM2 = CStr(PI_dr("CHOKUSO_NM2")).Trim
-        PO_Struct.GENKAKE_FL = CType(CInt(PI_dr("GENKAKE_FL")), SlipDefinitions.genmGenKakeFl)
-        PO_Struct.TAX_PROC_FL = CType(CInt(PI_dr("TAX_PROC_FL")), SlipDefinitions.genmTaxProcFl)
+        PO_Struct.GENKAKE_FL = CType(CInt(PI_dr("GENKAKE_FL")), FKDef.genmGenKakeFl)
+        PO_Struct.TAX_PROC_FL = CType(CInt(PI_dr("TAX_PROC_FL")), FKDef.genmTaxProcFl)
         PO_Struct.MEMO = CStr(PI_dr("MEMO")).Trim
         ' Current rows carry the constant 0 from the SELECT and log rows carry their stored
         ' LOG_FL.
-        PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), SlipDefinitions.genmLogKbn)
+        PO_Struct.LOG_FL = CType(CInt(PI_dr("LOG_FL")), FKDef.genmLogKbn)
     End Sub
 #End Region
 
@@ -858,10 +858,10 @@ Public Module HtuLookup
         Public CHOKUSO_NM1 As String
         Public CHOKUSO_NM2 As String
         Public KENMEI As String
-        Public GENKAKE_FL As SlipDefinitions.genmGenKakeFl
-        Public TAX_PROC_FL As SlipDefinitions.genmTaxProcFl
+        Public GENKAKE_FL As FKDef.genmGenKakeFl
+        Public TAX_PROC_FL As FKDef.genmTaxProcFl
         Public MEMO As String
-        Public LOG_FL As SlipDefinitions.genmLogKbn
+        Public LOG_FL As FKDef.genmLogKbn
         '--------------------------------------------------------------------------------
         '   初期化
         '--------------------------------------------------------------------------------
@@ -879,10 +879,10 @@ Public Module HtuLookup
             KENMEI = ""
             CHOKUSO_NM1 = ""
             CHOKUSO_NM2 = ""
-            GENKAKE_FL = SlipDefinitions.genmGenKakeFl.Kake
-            TAX_PROC_FL = SlipDefinitions.genmTaxProcFl.SeiqSoto
+            GENKAKE_FL = FKDef.genmGenKakeFl.Kake
+            TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto
             MEMO = ""
-            LOG_FL = SlipDefinitions.genmLogKbn.Worning
+            LOG_FL = FKDef.genmLogKbn.Worning
 
         End Sub
     End Structure

@@ -575,7 +575,7 @@ ExitProc:
                         work = row(fmtColName).ToString.Trim
 
                         If work <> "" Then
-                            row(fmtColName) = CommonDateUtils.Com06_DayFmt(CommonDateUtils.Com06_99toDD(row(fmtColName).ToString))
+                            row(fmtColName) = Com06.Com06_DayFmt(Com06.Com06_99toDD(row(fmtColName).ToString))
                         End If
                     End If
                 Next

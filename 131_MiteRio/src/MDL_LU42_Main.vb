@@ -6,7 +6,7 @@ Module MDL_LU42_Main
     '二重起動回避用のMutex
     Private m_mutex As System.Threading.Mutex
 
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     Public m_jokenNo As Integer
     Public m_joken As Joken
 
@@ -127,7 +127,7 @@ Module MDL_LU42_Main
         ''' <summary>
         ''' 構造体コピー処理
         ''' </summary>
-        Public Sub CopyItem(ByRef PI_Unyo As AppHelper.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
 
             TAN_CD = PI_Unyo.TAN_CD
             PGID = PI_Unyo.PGID

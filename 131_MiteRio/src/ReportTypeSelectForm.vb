@@ -18,7 +18,7 @@ Public Class ReportTypeSelectForm
         Dim selectRowNo As Integer = -1
 
         Try
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             'シートタブを非表示にする
             ReportSpread.TabStripPolicy = FarPoint.Win.Spread.TabStripPolicy.Never

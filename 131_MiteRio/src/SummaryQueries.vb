@@ -1284,12 +1284,12 @@ Module SummaryQueries
         ' 0.
         strSql.AppendLine("  INNER JOIN D08_JYU_SYUKKA AS RI ON ")
         strSql.AppendLine("  B.JDATA_NO = RI.JDATA_NO AND B.JMEI_SEQ = RI.JMEI_SEQ AND ")
-        strSql.AppendLine("  RI.KAISYA_CD = '" & AppHelper.gstrKaiCd & "' ")
+        strSql.AppendLine("  RI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" WHERE ")
         ' Lines whose SYUKKA_FL equals genmChakFlag.Mi are dropped; the remaining columns already
         ' return 0 for them.
         strSql.AppendLine("  B.SYUKKA_FL <> " & CStr(genmChakFlag.Mi) & " AND ")
-        strSql.AppendLine("  B.KAISYA_CD = '" & AppHelper.gstrKaiCd & "' ")
+        strSql.AppendLine("  B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" GROUP BY B.JDATA_NO, B.JMEI_SEQ ")
         strSql.AppendLine(") AS SUMI ON ")
         strSql.AppendLine(" SUMI.JDATA_NO = B.JDATA_NO AND SUMI.JMEI_SEQ = B.JMEI_SEQ ")
@@ -1310,10 +1310,10 @@ Module SummaryQueries
         strSql.AppendLine("  D22_HTU_BD AS B ")
         strSql.AppendLine("  INNER JOIN D23_HTU_NYUUKA AS RI ON ")
         strSql.AppendLine("  B.HDATA_NO = RI.HDATA_NO AND B.HMEI_SEQ = RI.HMEI_SEQ AND ")
-        strSql.AppendLine("  RI.KAISYA_CD = '" & AppHelper.gstrKaiCd & "' ")
+        strSql.AppendLine("  RI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" WHERE ")
         strSql.AppendLine("  B.NYUUKA_FL <> " & CStr(genmChakFlag.Mi) & " AND ")
-        strSql.AppendLine("  B.KAISYA_CD = '" & AppHelper.gstrKaiCd & "' ")
+        strSql.AppendLine("  B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" GROUP BY B.HDATA_NO, B.HMEI_SEQ ")
         strSql.AppendLine(") AS SUMI ON ")
         strSql.AppendLine(" SUMI.HDATA_NO = B.HDATA_NO AND SUMI.HMEI_SEQ = B.HMEI_SEQ ")

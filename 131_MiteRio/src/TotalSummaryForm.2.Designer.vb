@@ -1,5 +1,5 @@
 Partial Class TotalSummaryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents panel1 As Panel
     Friend WithEvents Label2 As Label

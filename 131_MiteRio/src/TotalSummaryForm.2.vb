@@ -1,5 +1,5 @@
 Partial Public Class TotalSummaryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Slots 0–3 hold aggregate/sort levels 1–4. There are only three total checkboxes, with
@@ -48,7 +48,7 @@ Partial Public Class TotalSummaryForm
             '// CommonFormBaseアセンブリ内の、CommonFormBaseを継承していないフォームのコンストラクタ内で
             '// INIファイルの値を取得、設定している処理を以下に追加
 
-            If CommonFileHelper.Com05_IniGet(AppHelper.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 And strWk <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 And strWk <> "" Then
                 ' CStr of a FormWindowState gives its numeric text, which matches how FormClosing
                 ' writes it. A saved Minimized state restores nothing, so the form opens at its
                 ' designer size and position.
@@ -57,19 +57,19 @@ Partial Public Class TotalSummaryForm
                     Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 ElseIf strWk <> CStr(System.Windows.Forms.FormWindowState.Minimized) Then
                     '最小化でもなかったら「標準」(最小化は保存していない)
-                    If CommonFileHelper.Com05_IniGet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 And strWk <> "" Then Me.Width = strWk
-                    If CommonFileHelper.Com05_IniGet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = 0 And strWk <> "" Then Me.Height = strWk
-                    If CommonFileHelper.Com05_IniGet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = 0 And strWk <> "" Then Me.Top = strWk
-                    If CommonFileHelper.Com05_IniGet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = 0 And strWk <> "" Then Me.Left = strWk
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 And strWk <> "" Then Me.Width = strWk
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = 0 And strWk <> "" Then Me.Height = strWk
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = 0 And strWk <> "" Then Me.Top = strWk
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = 0 And strWk <> "" Then Me.Left = strWk
                 End If
             End If
 
-            If CommonFileHelper.Com05_IniGet(AppHelper.gstrMyPgIniFullPath, Me.Name, "DirNm", strWk) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "DirNm", strWk) = 0 Then
                 Me.DirectoryNameText.Text = strWk.Trim
             End If
 
             ' The Excel template file name is built from the program ID and program name.
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppHelper.gstrPgID & "_" & AppHelper.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' Docking is laid out from the back of the z-order forward. After these three calls
             ' pnlTitle is furthest back, then pnlFoot, then pnl1, so the title and footer panels
@@ -110,7 +110,7 @@ Partial Public Class TotalSummaryForm
         Try
 
             'アクティブPG更新（表示項目登録/リボン制御)
-            If AppHelper.FK01_UpdateActivePG(AppHelper.gstrPgID, Me.Handle, strErrMsg) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsg) < 0 Then
                 ' Exit Sub inside Try still runs Finally. A message set by the failed call is
                 ' shown there and the mode switches to InitErr instead of Init.
                 Exit Sub
@@ -118,7 +118,7 @@ Partial Public Class TotalSummaryForm
 
 
             'ショートカットキー設定
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, New String() _
+            CtlDef.SetShortcuts(Me, GcShortcut1, New String() _
                            {"txtJokenNm", "TaxIncludedCheck", "cboZeiSyutuHou", "ParentAggregateCombo", "DirectoryNameText"}, True)
 
 
@@ -126,7 +126,7 @@ Partial Public Class TotalSummaryForm
             strData = ""
             ' The return value is ignored. A blank result means no condition was chosen last time,
             ' and it maps to 0 (new).
-            Call AppHelper.FK01_GetUnyoInfoOne("LU42", AppHelper.gstrInpMan, "ZenkaiSelectIndex", strData, strErrMsg, "", "", "")
+            Call FK01.FK01_GetUnyoInfoOne("LU42", FK01.gstrInpMan, "ZenkaiSelectIndex", strData, strErrMsg, "", "", "")
             If strData.Trim = "" Then
                 m_jokenNo = 0
             Else
@@ -181,28 +181,28 @@ Partial Public Class TotalSummaryForm
         Dim strErrMsg As String = ""
 
         'ログ書き込み
-        Call AppHelper.FK01_WriteOpeLog("終了", "")
+        Call FK01.FK01_WriteOpeLog("終了", "")
 
         ' The selected condition number is saved only after the mode has left Init. It is the
         ' value the next Load reads as ZenkaiSelectIndex.
         If m_mode <> MyMode.Init Then
             '初期状態以外なら、選択していた項目番号を記録
-            Call AppHelper.FK01_WriteUnyoInfo("LU42", AppHelper.gstrInpMan, "ZenkaiSelectIndex", CStr(m_jokenNo), strErrMsg, True, True, "", "", "", "")
+            Call FK01.FK01_WriteUnyoInfo("LU42", FK01.gstrInpMan, "ZenkaiSelectIndex", CStr(m_jokenNo), strErrMsg, True, True, "", "", "", "")
         End If
 
         'ウィンドウの状態をiniファイルに記録
-        Call CommonFileHelper.Com05_IniSet(AppHelper.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
 
         '通常（縮小時）の大きさを格納する
-        Call CommonFileHelper.Com05_IniSet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
         ' These are the form's current bounds. On load they are applied only when the saved state
         ' is neither Maximized nor Minimized.
-        Call CommonFileHelper.Com05_IniSet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        Call CommonFileHelper.Com05_IniSet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        Call CommonFileHelper.Com05_IniSet(AppHelper.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         'ExcelDL先ID記録（感覚的にINIに保存したい）
-        Call CommonFileHelper.Com05_IniSet(AppHelper.gstrMyPgIniFullPath, Me.Name, "DirNm", Me.DirectoryNameText.Text)
+        Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "DirNm", Me.DirectoryNameText.Text)
 
         Exit Sub
 
@@ -211,7 +211,7 @@ Partial Public Class TotalSummaryForm
     Private Sub FRM_LU42_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         ' While a dropdown is open, Enter and Delete are left to the dropdown.
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode
@@ -400,7 +400,7 @@ Partial Public Class TotalSummaryForm
                 ' The setting is used as a list position, not as an item value. 0 selects 調整税出力
                 ' (value 1) and 1 selects 一括税出力 (value 0). If the items are reordered, a saved
                 ' setting will pick a different item.
-                .SelectedIndex = AppHelper.gunyZEI_SANSYUTU
+                .SelectedIndex = FK01.gunyZEI_SANSYUTU
             End With
 
             'コンボボックス
@@ -432,20 +432,20 @@ Partial Public Class TotalSummaryForm
             Me.txtDenYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
             ' The From date's yyyyMM is combined with day 99 (yyyyMM99), and Com06_99toDD turns
             ' that into the To date.
-            Me.txtDenYmdTo.Text = CommonDateUtils.Com06_99toDD(Me.txtDenYmdFr.Text.Substring(0, 6) & "99")
+            Me.txtDenYmdTo.Text = Com06.Com06_99toDD(Me.txtDenYmdFr.Text.Substring(0, 6) & "99")
 
             '事業所コンボを設定
-            Call ComboHelper.FK04_SetCombo_Jigyou(True, strErrMsg, Me.BusinessUnitCombo)
+            Call FK04.FK04_SetCombo_Jigyou(True, strErrMsg, Me.BusinessUnitCombo)
 
             ' Any message left by FK04_SetCombo_Jigyou is cleared here, so it is never shown and
             ' does not count as a failure.
             strErrMsg = ""
-            If AppHelper.gunyKNSK_INIT_JIGYOU = SlipDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 'ログイン事業所を初期表示
-                Call ComboHelper.FK04_GetComboSelectIndex(Me.BusinessUnitCombo, AppHelper.gstrInpJigyou, True, -1, 0)
+                Call FK04.FK04_GetComboSelectIndex(Me.BusinessUnitCombo, FK01.gstrInpJigyou, True, -1, 0)
             Else
                 '空白を初期表示
-                Call ComboHelper.FK04_GetComboSelectIndex(Me.BusinessUnitCombo, "", True, -1, 0)
+                Call FK04.FK04_GetComboSelectIndex(Me.BusinessUnitCombo, "", True, -1, 0)
             End If
 
             '得意先参照（Fr-To)

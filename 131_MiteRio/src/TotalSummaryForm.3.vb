@@ -1,5 +1,5 @@
 Partial Public Class TotalSummaryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
     ' メンバー定数宣言
 
     '周辺コントロール
@@ -53,7 +53,7 @@ Partial Public Class TotalSummaryForm
                 Next
 
                 TaxIncludedCheck.Checked = .Zeikomi
-                ComboHelper.FK04_GetComboSelectIndex( _
+                FK04.FK04_GetComboSelectIndex( _
                     cboZeiSyutuHou, _
                     .ZeiSyutuHou, _
                     True, _
@@ -604,7 +604,7 @@ Exit_Function:
 
             ' The log is written after validation and before the save dialog, so it is written
             ' even when the dialog is cancelled.
-            AppHelper.FK01_WriteOpeLog("エクセル", "伝票日付: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text & ", 事業所コード: " & Me.BusinessUnitCombo.Text)
+            FK01.FK01_WriteOpeLog("エクセル", "伝票日付: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text & ", 事業所コード: " & Me.BusinessUnitCombo.Text)
 
             Dim dlgFile As New SaveFileDialog
 
@@ -650,12 +650,12 @@ Exit_Function:
 
             ' A nonzero result means the template is missing at gstrXlsDirNm\m_ExcelTemplateNm,
             ' and the run stops before any data is fetched.
-            If CommonFileHelper.Com05_CheckFileExist(AppHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
-                ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & AppHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+                ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
-            m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ確認中", "データ出力中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ確認中", "データ出力中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
 
@@ -696,7 +696,7 @@ Exit_Function:
             ' showing ErrMsg still happen.
             Try
                 If Not m_frmSyori Is Nothing Then
-                    AppHelper.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If

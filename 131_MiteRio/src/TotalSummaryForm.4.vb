@@ -3,7 +3,7 @@ Imports OfficeOpenXml
 Imports OfficeOpenXml.Style
 
 Partial Public Class TotalSummaryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 
 #Region "この画面のデータを一覧Excel(yyyyMMdd-hhmmss.xlsx)ファイル出力"
@@ -49,7 +49,7 @@ Partial Public Class TotalSummaryForm
             m_frmSyori.SetBarValue(PI_ds.Tables(0).Rows.Count - 1, 0, 0)
 
             Dim xlsTmpFile As FileInfo
-            xlsTmpFile = New FileInfo(AppHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+            xlsTmpFile = New FileInfo(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
 
             Dim XlsPkg As ExcelPackage
             XlsPkg = New ExcelPackage(xlsTmpFile)
@@ -483,7 +483,7 @@ Partial Public Class TotalSummaryForm
             m_frmSyori.SetBarValue((wTbl_syu1.Rows.Count * m_joken.OutputItem.Count) + m_joken.OutputItem.Count, 0, 0)
 
             Dim xlsTmpFile As FileInfo
-            xlsTmpFile = New FileInfo(AppHelper.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+            xlsTmpFile = New FileInfo(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
 
             Dim XlsPkg As ExcelPackage
             XlsPkg = New ExcelPackage(xlsTmpFile)

@@ -10,7 +10,7 @@ Imports OfficeOpenXml.Style
 
 
 Partial Public Class TotalSummaryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "EXCEL出力"
 

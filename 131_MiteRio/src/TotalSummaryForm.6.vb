@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Input.Interop
 
 Partial Public Class TotalSummaryForm
-    Inherits CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region " 入力項目の値変更時処理 "
     Private Sub cboDenpyo_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboDenpyo.Validated
@@ -130,7 +130,7 @@ Partial Public Class TotalSummaryForm
             TaxIncludedCheck.Checked = False
 
             '消費税計算方法初期化
-            cboZeiSyutuHou.SelectedIndex = AppHelper.gunyZEI_SANSYUTU
+            cboZeiSyutuHou.SelectedIndex = FK01.gunyZEI_SANSYUTU
 
             '親子集約初期化
             ParentAggregateCombo.SelectedIndex = 0

@@ -48,7 +48,7 @@ Partial Public Class TotalSummaryForm
                     strWork = "明細納期" Then
                 ctlChk.Checked = False
                 ctlChk.Enabled = False
-                ctlChk.BackColor = ControlDefaults.lockedBackColor
+                ctlChk.BackColor = CtlDef.lockedBackColor
             Else
                 ctlChk.Enabled = True
                 ctlChk.BackColor = ctlChk.Parent.BackColor

@@ -231,7 +231,7 @@ Public Class DailyTransactionForm
         ' F1 is ignored while a dropdown is open, so it does not start a search there. It is also
         ' ignored while the form is disabled during a search, which keeps the DoEvents in the
         ' loops from re-entering.
-        If ControlHelper.GetCustomControlIsDroppedDown(ActiveControl) = True OrElse Me.Enabled = False Then Return
+        If CtlDef.GetCustomControlIsDroppedDown(ActiveControl) = True OrElse Me.Enabled = False Then Return
 
         Select Case e.KeyCode
             Case Keys.F1
@@ -369,7 +369,7 @@ Public Class DailyTransactionForm
             If FncErrCheck() < 0 Then Return
 
 
-            m_frmSyori = New ProgressForm(Me, True, "データ取得中", "データ表示中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' 対象データ取得
@@ -1309,7 +1309,7 @@ Public Class DailyTransactionForm
             End If
 
             'プログレスバー起動
-            m_frmSyori = New ProgressForm(Me, True, "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             If PrintData(PI_ForExcel) < 0 Then Exit Try

@@ -9,19 +9,19 @@ Module MDL_LU44_Main
     ''' Must be set before GetData runs. If it is left Nothing, the progress calls throw and GetData
     ''' returns -255.
     ''' </summary>
-    Public m_frmSyori As ProgressForm = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     Public m_Joken As Joken
     Private m_mutex As System.Threading.Mutex
 
     Public ReadOnly Property SpreadGokeiBkColor As System.Drawing.Color
         Get
-            Return AppState.gcolorGokeiBack
+            Return FK01.gcolorGokeiBack
         End Get
     End Property
 
     Public ReadOnly Property SpreadGokeiFontColor As System.Drawing.Color
         Get
-            Return AppState.gcolorGokeiFore
+            Return FK01.gcolorGokeiFore
         End Get
     End Property
 
@@ -52,17 +52,17 @@ Module MDL_LU44_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'PG-ID設定--------------------------------------------------
-                AppState.gstrPgID = C_PG_ID
+                FK01.gstrPgID = C_PG_ID
                 ' Leaving by GoTo still runs Finally, which shows ErrMsg and releases the mutex,
                 ' but it skips FK01_Finalize.
-                If AppState.FK01_Initialize(True, ErrMsg) <> 0 Then GoTo exits
+                If FK01.FK01_Initialize(True, ErrMsg) <> 0 Then GoTo exits
 
                 Using dlgAbout As New DailyTransactionForm
                     If dlgAbout.DialogResult <> DialogResult.Abort Then
                         Application.Run(dlgAbout)
                     End If
                 End Using
-                AppState.FK01_Finalize()
+                FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception

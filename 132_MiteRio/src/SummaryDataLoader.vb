@@ -32,8 +32,8 @@ Module SummaryDataLoader
             Me.BusinessName = ""
             ' The business code defaults to the login unit only under this setting; otherwise it
             ' stays empty and no unit filter is applied.
-            If AppState.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
-                Me.BusinessCode = AppState.gstrInpJigyou
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                Me.BusinessCode = FK01.gstrInpJigyou
             Else
                 Me.BusinessCode = ""
             End If
@@ -249,10 +249,10 @@ Module SummaryDataLoader
                 Sb.AppendLine(" FROM ")
                 If PI_Type = enmDataType.Uri Then
                     Sb.AppendLine(" D11_URI_HD AS H ")
-                    Sb.AppendLine(" INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+                    Sb.AppendLine(" INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
                 Else
                     Sb.AppendLine(" D31_SIR_HD AS H ")
-                    Sb.AppendLine(" INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+                    Sb.AppendLine(" INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
                 End If
                 Sb.AppendLine("WHERE ")
                 ' Only rows with KEIJO_FL = 1 are totalled. Every optional condition ends in AND
@@ -277,12 +277,12 @@ Module SummaryDataLoader
                     Sb.AppendLine(" H.JIGYOU_CD = '" & SqlStr(m_Joken.BusinessCode) & "' AND ")
                 End If
                 ' Company is matched on the header here and on the body in the join.
-                Sb.AppendLine(" H.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+                Sb.AppendLine(" H.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
             Next
             Sb.AppendLine(")) AS A  ")
             Sb.AppendLine("GROUP BY DENKU_CD ")
 
-            If AppState.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
                 PO_ErrMsg = "データの読み込みに失敗しました（売上、仕入）"
                 Exit Try
             End If
@@ -320,10 +320,10 @@ Module SummaryDataLoader
             Sb.AppendLine("FROM ")
             If PI_Type = enmDataType.Receipt Then
                 Sb.AppendLine(" D71_NYUKN_HD AS H ")
-                Sb.AppendLine(" INNER JOIN D72_NYUKN_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+                Sb.AppendLine(" INNER JOIN D72_NYUKN_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
             Else
                 Sb.AppendLine(" D81_SHA_HD AS H ")
-                Sb.AppendLine(" INNER JOIN D82_SHA_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+                Sb.AppendLine(" INNER JOIN D82_SHA_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
             End If
             Sb.AppendLine("WHERE ")
             ' Kake takes flags 0 and 2 and Advance takes 1 and 2, so flag-2 slips count under
@@ -355,11 +355,11 @@ Module SummaryDataLoader
             If m_Joken.BusinessCode <> "" Then
                 Sb.AppendLine(" H.JIGYOU_CD = '" & SqlStr(m_Joken.BusinessCode) & "' AND ")
             End If
-            Sb.AppendLine(" H.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+            Sb.AppendLine(" H.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
             ' Grouped by the body's slip code, so a period with no matching lines yields no rows.
             Sb.AppendLine("GROUP BY B.DENKU_CD ")
 
-            If AppState.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
                 PO_ErrMsg = "データの読み込みに失敗しました（入金、支払）"
                 Exit Try
             End If
@@ -413,7 +413,7 @@ ExitSub:
                 End Select
                 Sb.AppendLine(" FROM ")
                 Sb.AppendLine("  D41_NYUSYU_HD AS H ")
-                Sb.AppendLine("  INNER JOIN D42_NYUSYU_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "' ")
+                Sb.AppendLine("  INNER JOIN D42_NYUSYU_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "' ")
                 ' Payment terms are not applied to stock moves; dates and business code are.
                 Sb.AppendLine(" WHERE ")
                 If m_Joken.SlipDateFrom <> "" Then
@@ -440,12 +440,12 @@ ExitSub:
                     Case Else
                         Sb.AppendLine("  (B.DENKU_CD = '712' OR  B.DENKU_CD = '710') AND ")
                 End Select
-                Sb.AppendLine("  H.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+                Sb.AppendLine("  H.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
             Next
             ' Closes the last branch; there is no outer SELECT around the union.
             Sb.AppendLine(")")
 
-            If AppState.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
                 PO_ErrMsg = "データの読み込みに失敗しました（入出庫）"
                 Exit Try
             End If
@@ -492,9 +492,9 @@ ExitSub:
             If m_Joken.BusinessCode <> "" Then
                 Sb.AppendLine(" H.JIGYOU_CD = '" & SqlStr(m_Joken.BusinessCode) & "' AND ")
             End If
-            Sb.AppendLine(" H.KAISYA_CD = '" & SqlStr(AppState.gstrKaiCd) & "'")
+            Sb.AppendLine(" H.KAISYA_CD = '" & SqlStr(FK01.gstrKaiCd) & "'")
 
-            If AppState.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sb.ToString, PO_ds, CStr(PI_Type)) < 0 Then
                 PO_ErrMsg = "データの読み込みに失敗しました（生産）"
                 Exit Try
             End If

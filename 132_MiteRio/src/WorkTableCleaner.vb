@@ -27,7 +27,7 @@ Public Module WorkTableCleaner
             Dim strSQL As String
             ' Doubling single quotes keeps the terminal ID inside the SQL literal, so only this
             ' terminal's rows are removed.
-            strSQL = "DELETE FROM " & PI_TblNm & " WHERE TANID = '" & Replace(AppState.gstrTanmatu, "'", "''") & "'"
+            strSQL = "DELETE FROM " & PI_TblNm & " WHERE TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "'"
             ' Any nonzero result counts as failure.
             If gcnnMain.RunSql(strSQL, 0) <> 0 Then
                 PO_ErrMsg = "ワークテーブルのクリアに失敗しました。" & vbCrLf & "（" & PI_TblNm & "）"

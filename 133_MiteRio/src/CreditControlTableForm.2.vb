@@ -120,7 +120,7 @@ Partial Public Class CreditControlTableForm
         Dim ErrMsg As String = ""
         Try
             'エクセルテンプレート名設定
-            m_ExcelTemplateNm = "FkHb_ListFmt" & CommonGlobals.gstrPgID & "_" & CommonGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             Me.Text = lblFrmTitle.Text
             ' ************************************************************
@@ -150,8 +150,8 @@ Partial Public Class CreditControlTableForm
             FK04.FK04_SetCombo_Jigyou(True, ErrMsg, BusinessCombo)
             ' When the initial-business setting is LoginJigyou, the login business is preselected.
             ' Otherwise an empty code is passed.
-            If CommonGlobals.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
-                FK04.FK04_GetComboSelectIndex(CObj(BusinessCombo), CommonGlobals.gstrInpJigyou, True, -1, 0)
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
+                FK04.FK04_GetComboSelectIndex(CObj(BusinessCombo), FK01.gstrInpJigyou, True, -1, 0)
             Else
                 FK04.FK04_GetComboSelectIndex(CObj(BusinessCombo), "", True, -1, 0)
             End If
@@ -193,15 +193,15 @@ Partial Public Class CreditControlTableForm
             '==============================================
             '==  操作ログ書き込み
             '==============================================
-            CommonGlobals.FK01_WriteOpeLog("終了", "")
+            FK01.FK01_WriteOpeLog("終了", "")
             '==============================================
             '==  ウィンドウの状態保存等
             '==============================================
-            IniFileAccess.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_FORM_STATE, CStr(Me.WindowState))
-            IniFileAccess.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_FORM_WIDTH, CStr(Me.Width))
-            IniFileAccess.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_FORM_HIGHT, CStr(Me.Height))
-            IniFileAccess.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_LOCATION_TOP, CStr(Me.Top))
-            IniFileAccess.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_LOCATION_LEFT, CStr(Me.Left))
+            Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_FORM_STATE, CStr(Me.WindowState))
+            Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_FORM_WIDTH, CStr(Me.Width))
+            Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_FORM_HIGHT, CStr(Me.Height))
+            Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_LOCATION_TOP, CStr(Me.Top))
+            Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FRM, CSTR_INI_KEY_LOCATION_LEFT, CStr(Me.Left))
             '==============================================
             '==  ini情報　更新処理
             '==============================================
@@ -212,7 +212,7 @@ Partial Public Class CreditControlTableForm
                 Exit Sub
             End If
 
-            IniFileAccess.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FIXED, _
+            Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FIXED, _
                                      CSTR_INI_PRINTER_YOSIN, cboPrinter.SelectedItem.Text)
         Catch ex As Exception
 
@@ -284,7 +284,7 @@ Partial Public Class CreditControlTableForm
             ''
 
             '操作ログ書き込み
-            CommonGlobals.FK01_WriteOpeLog("印刷", Me.cboSyutuType.Text & _
+            FK01.FK01_WriteOpeLog("印刷", Me.cboSyutuType.Text & _
                                   ", 伝票日付: " & Me.txtDenDay.Text & "以前, " & _
                                   "手形期日: " & Me.txtTegDay.Text & "以降")
 
@@ -320,7 +320,7 @@ Partial Public Class CreditControlTableForm
             End If
 
             '' デフォルトプリンタ設定
-            CommonGlobals.FK01_SetDefaultPrinter(strDefaultPrinter)
+            FK01.FK01_SetDefaultPrinter(strDefaultPrinter)
 
             ' ********************************************************************************
             '　チェック：ヘッダー
@@ -384,7 +384,7 @@ Partial Public Class CreditControlTableForm
             '' プレビュー実行
             Me.Cursor = Cursors.WaitCursor
 
-            CommonGlobals.FK01_FncToTopGamen(Me.Handle, "")
+            FK01.FK01_FncToTopGamen(Me.Handle, "")
             Dim prev As New FRM_COM01_Preview( _
                                     MyPrintInfo.Rows(noMeisaiPtn).Item("ViewCaption").ToString, _
                                     MyPrintInfo.Rows(noMeisaiPtn).Item("ViewSaveName").ToString, _
@@ -412,7 +412,7 @@ Partial Public Class CreditControlTableForm
         Finally
 
             '' デフォルトプリンタを元に戻す
-            CommonGlobals.FK01_SetDefaultPrinter(CommonGlobals.gstrDefaultPrinterNm)
+            FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
             '' 終了処理を行った最中にあれば クローズ処理を行ってあげる
             If Not FRM_COM09_001 Is Nothing Then
                 FRM_COM09_001.Close()

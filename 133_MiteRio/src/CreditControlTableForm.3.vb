@@ -31,7 +31,7 @@ Partial Public Class CreditControlTableForm
             ' The saved path is keyed by Me.Name, so renaming the form loses the remembered
             ' location. Only the folder is reused; the dialog always proposes the default file
             ' name.
-            If Com05_IniGet(CommonGlobals.gstrMyPgIniFullPath, Me.Name, "XlsPath", WorkXlsOutPath) = 0 And
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", WorkXlsOutPath) = 0 And
                     WorkXlsOutPath <> "" Then
                 strXlsOutFullPath = WorkXlsOutPath
                 Dim intSepRtn As Integer = Com05_PathSeparate(strXlsOutFullPath, WorkXlsOutDir, WorkXlsOutFileNm)
@@ -39,12 +39,12 @@ Partial Public Class CreditControlTableForm
                 ' A negative result means the saved path could not be split, so both the folder
                 ' and the name fall back to the temp defaults.
                 If intSepRtn < 0 Then
-                    WorkXlsOutDir = CommonGlobals.gstrMyTmpDirNm         '失敗時TEMP
+                    WorkXlsOutDir = FK01.gstrMyTmpDirNm         '失敗時TEMP
                     WorkXlsOutFileNm = "与信管理表.xlsx"                        '失敗時既定ファイル名
                 End If
             Else
-                strXlsOutFullPath = CommonGlobals.gstrMyTmpDirNm & "\与信管理表.xlsx"               'TEMP
-                WorkXlsOutDir = CommonGlobals.gstrMyTmpDirNm                         'TEMP
+                strXlsOutFullPath = FK01.gstrMyTmpDirNm & "\与信管理表.xlsx"               'TEMP
+                WorkXlsOutDir = FK01.gstrMyTmpDirNm                         'TEMP
                 WorkXlsOutFileNm = "与信管理表.xlsx"                    '既定ファイル名
             End If
 
@@ -54,7 +54,7 @@ Partial Public Class CreditControlTableForm
             End If
             ' The path is stored before any data is fetched, so it is remembered even when the
             ' export later fails or finds no rows.
-            Com05_IniSet(CommonGlobals.gstrMyPgIniFullPath, Me.Name, "XlsPath", strXlsOutFullPath)                           'ini書き込み
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", strXlsOutFullPath)                           'ini書き込み
 
             Me.Cursor = Cursors.WaitCursor                            'マウスカーソルを「砂時計」にする
 
@@ -66,7 +66,7 @@ Partial Public Class CreditControlTableForm
             Me.Enabled = False
 
             'ログ出力
-            CommonGlobals.FK01_WriteOpeLog("エクセル", Me.cboSyutuType.Text & ", 伝票日付: " & Me.txtDenDay.Text & "以前, 手形期日: " & Me.txtTegDay.Text & "以降")
+            FK01.FK01_WriteOpeLog("エクセル", Me.cboSyutuType.Text & ", 伝票日付: " & Me.txtDenDay.Text & "以前, 手形期日: " & Me.txtTegDay.Text & "以降")
 
             'エラーチェック
             If ChkHeaderInput() = False Then
@@ -119,7 +119,7 @@ Partial Public Class CreditControlTableForm
 
             Me.Cursor = Cursors.WaitCursor
             '出力
-            Call CommonGlobals.FK01_FncToTopGamen(MyBase.Handle, "")
+            Call FK01.FK01_FncToTopGamen(MyBase.Handle, "")
 
             '(2)印刷プレビューを表示する
             Dim frmPreview As New FRM_COM01_Preview("与信管理表", strXlsOutFullPath, "")
@@ -130,7 +130,7 @@ Partial Public Class CreditControlTableForm
             frmPreview.Dispose()
 
             '(4)Excel出力：画面をフロント化
-            Call CommonGlobals.FK01_FncToTopGamen(MyBase.Handle, "")
+            Call FK01.FK01_FncToTopGamen(MyBase.Handle, "")
 
             'エクセル出力の変換マクロ実行
             writeForm = New FRM_COM09_001(Me, True, New String() {"エクセル編集中"})
@@ -138,13 +138,13 @@ Partial Public Class CreditControlTableForm
 
             ' The macro gets the file path and the page row settings as strings. A non-zero result
             ' ends here without opening the file, and Finally closes this second progress form.
-            If Com08.COM08_RunMacro2(CommonGlobals.gstrXlsDirNm, C_XLS_CONVERT_FILENM, C_XLS_CONVERT_MACRONM, strXlsOutFullPath, strMsg _
+            If Com08.COM08_RunMacro2(FK01.gstrXlsDirNm, C_XLS_CONVERT_FILENM, C_XLS_CONVERT_MACRONM, strXlsOutFullPath, strMsg _
                     , New String() {strXlsOutFullPath, CStr(LU52_Const.CINT_PAGE_ROW), CStr(LU52_Const.CINT_PAGE_START_ROW)}) <> 0 Then
                 Exit Sub
             End If
             writeForm.CountUp(0)
 
-            Call CommonGlobals.FK01_FncToTopGamen(MyBase.Handle, strMsg)
+            Call FK01.FK01_FncToTopGamen(MyBase.Handle, strMsg)
 
             writeForm.Close()
             writeForm.Dispose()
@@ -181,14 +181,14 @@ Partial Public Class CreditControlTableForm
         Dim strMsg As String = String.Empty
         Try
             'プログラムＩＤの記録と二重起動チェック 
-            intRtn = CommonGlobals.FK01_UpdateActivePG(MDL_LU52_Main.ProgramId, Me.Handle, strMsg)
+            intRtn = FK01.FK01_UpdateActivePG(MDL_LU52_Main.ProgramId, Me.Handle, strMsg)
             ' Anything below CINT_RET_EXIST stops start-up without showing a message here.
             If intRtn < LU52_Const.CINT_RET_EXIST Then
                 Return False
             End If
 
             'メニューＤＢの初期化及びバージョンチェック
-            intRtn = CommonGlobals.FK01_Initialize(True, strMsg)
+            intRtn = FK01.FK01_Initialize(True, strMsg)
             ' Any result other than CINT_RET_EXIST shows the returned message and stops start-up.
             If Not intRtn.Equals(LU52_Const.CINT_RET_EXIST) Then
                 MessageBox.Show(strMsg, LU52_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -234,7 +234,7 @@ Partial Public Class CreditControlTableForm
             Dim myPrinter As String = ""
 
             Dim strNo2w As String = ""
-            If Com05_IniGet(CommonGlobals.gstrMyPgIniFullPath, CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_PRINTER_YOSIN, strPrinter) = 0 And
+            If Com05_IniGet(FK01.gstrMyPgIniFullPath, CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_PRINTER_YOSIN, strPrinter) = 0 And
                     strPrinter <> "" Then
                 strNo2w = Trim(strPrinter)
             End If

@@ -425,9 +425,9 @@ Partial Public Class CreditControlTableForm
         Try
 
             'デザインファイル有無チェック
-            If IniFileAccess.Com05_CheckFileExist(CommonGlobals.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm, False) <> 0 Then
                 MessageBox.Show("デザインファイルがありません" & vbCrLf &
-                                "(" & CommonGlobals.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")",
+                                "(" & FK01.gstrXlsDirNm & "\" & Me.m_ExcelTemplateNm & ")",
                         LU52_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
             End If
@@ -477,14 +477,14 @@ Partial Public Class CreditControlTableForm
             With strSQL
                 ' Only this terminal's and company's rows are deleted, so other terminals sharing
                 ' WLU52_YOSIN keep their work data.
-                .AppendLine("DELETE FROM WLU52_YOSIN WHERE TANID = '" & CommonGlobals.gstrTanmatu & "'")
-                .AppendLine("AND KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "'")
+                .AppendLine("DELETE FROM WLU52_YOSIN WHERE TANID = '" & FK01.gstrTanmatu & "'")
+                .AppendLine("AND KAISYA_CD = '" & FK01.gstrKaiCd & "'")
 
             End With
 
             ' A negative RunSql result is reported through PO_ErrMsg, and the caller stops on a
             ' non-empty message.
-            If CommonGlobals.gcnnMain.RunSql(strSQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) < 0 Then
                 PO_ErrMsg = LU52_Const.ERROR_WLU_CLEAR : Exit Function
             End If
 
@@ -542,12 +542,12 @@ Partial Public Class CreditControlTableForm
                 .AppendLine("TOKR.YSN_T_GAK,")
                 ' Server time is fetched once for the registration date and once for the
                 ' maintenance date.
-                .AppendLine("'" & CommonGlobals.gcnnMain.GetSvrTime(False) & "', ")
-                .AppendLine("'" & CommonGlobals.gcnnMain.GetSvrTime(False) & "' ")
+                .AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "', ")
+                .AppendLine("'" & FK01.gcnnMain.GetSvrTime(False) & "' ")
                 .AppendLine("FROM")
                 .AppendLine("(")
                 .AppendLine("SELECT ")
-                .AppendLine("'" & CommonGlobals.gstrTanmatu & "' AS TANID,")
+                .AppendLine("'" & FK01.gstrTanmatu & "' AS TANID,")
                 .AppendLine("TOK.KAISYA_CD,")
                 .AppendLine("TOK.SEQSK_CD,")
                 .AppendLine("TOK_RM.TOKSK_KBN1,")
@@ -592,7 +592,7 @@ Partial Public Class CreditControlTableForm
                 .AppendLine("FROM ")
                 .AppendLine("M32_TOKSK")
                 .AppendLine("WHERE")
-                .AppendLine("KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "' AND")
+                .AppendLine("KAISYA_CD = '" & FK01.gstrKaiCd & "' AND")
                 .AppendLine("SOUSAI_SIRSK_CD <> '' ")
                 ' Grouping leaves one row per customer and offset supplier code, so duplicate
                 ' master rows do not add extra rows to the join.
@@ -631,7 +631,7 @@ Partial Public Class CreditControlTableForm
 
                 ' This company condition is the only one always present, so it also keeps the
                 ' WHERE from ending in a dangling AND.
-                .AppendLine("M32.KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "' ")
+                .AppendLine("M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
                 ' Grouping here keeps one row per customer and offset code before the M42 join.
                 .AppendLine("GROUP BY M32.SEQSK_CD,SOSAI.SOUSAI_SIRSK_CD,M32.KAISYA_CD")
                 .AppendLine(") AS SOSAI_A")
@@ -643,7 +643,7 @@ Partial Public Class CreditControlTableForm
                 .AppendLine("LEFT JOIN(")
                 .AppendLine("SELECT TOKSK_CD,YSN_T_GAK,YSN_R_GAK,YSN_T_DAY,YSN_R_DAY ")
                 .AppendLine("FROM M32_TOKSK")
-                .AppendLine("WHERE KAISYA_CD='" & CommonGlobals.gstrKaiCd & "'")
+                .AppendLine("WHERE KAISYA_CD='" & FK01.gstrKaiCd & "'")
                 .AppendLine(") AS YSN ON")
                 ' Credit-limit dates and amounts come from the same customer master row, matched
                 ' by customer code.
@@ -653,14 +653,14 @@ Partial Public Class CreditControlTableForm
                 .AppendLine("SELECT TOKSK_CD,TOKSK_KBN1")
                 .AppendLine("FROM M32_TOKSK ")
                 .AppendLine("WHERE ")
-                .AppendLine("KAISYA_CD='" & CommonGlobals.gstrKaiCd & "' )")
+                .AppendLine("KAISYA_CD='" & FK01.gstrKaiCd & "' )")
                 .AppendLine("AS TOK_RM ON")
                 .AppendLine("TOK.SEQSK_CD = TOK_RM.TOKSK_CD")
                 .AppendLine(") AS TOKR")
 
             End With
 
-            If CommonGlobals.gcnnMain.RunSql(strSQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(strSQL.ToString, 0) < 0 Then
                 PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_TOKSK : Exit Function
             End If
 

@@ -219,7 +219,7 @@ Partial Public Class CreditControlTableForm
                 .AppendLine("WHERE " & vbCrLf)
                 ' Limits the update to this terminal's rows for the current company, so other
                 ' terminals' work rows are left alone.
-                .AppendLine(" WK.TANID = '" & EscapeSqlLiteral(CommonGlobals.gstrTanmatu) & "' AND WK.KAISYA_CD = '" & EscapeSqlLiteral(CommonGlobals.gstrKaiCd) & "' " & vbCrLf)
+                .AppendLine(" WK.TANID = '" & EscapeSqlLiteral(FK01.gstrTanmatu) & "' AND WK.KAISYA_CD = '" & EscapeSqlLiteral(FK01.gstrKaiCd) & "' " & vbCrLf)
 
 
             End With
@@ -227,10 +227,10 @@ Partial Public Class CreditControlTableForm
             DSet = New DataSet
 
             '更新実行
-            RtnCode = CommonGlobals.gcnnMain.ExecuteAdapter(UpdateSql.ToString, DSet, "")
+            RtnCode = FK01.gcnnMain.ExecuteAdapter(UpdateSql.ToString, DSet, "")
 
             Select Case RtnCode
-                Case Com01Err.Nml
+                Case Com01Err.Ok
 
                     '正常時
                     SQL_GetKaikake_I = 0
@@ -417,7 +417,7 @@ Partial Public Class CreditControlTableForm
                 .AppendLine(") AS A ON  ")
                 .AppendLine("A.SEQSK_CD=WK.SOUSAI_CD")
                 .AppendLine("WHERE " & vbCrLf)
-                .AppendLine(" WK.TANID = '" & EscapeSqlLiteral(CommonGlobals.gstrTanmatu) & "' AND WK.KAISYA_CD = '" & EscapeSqlLiteral(CommonGlobals.gstrKaiCd) & "' " & vbCrLf)
+                .AppendLine(" WK.TANID = '" & EscapeSqlLiteral(FK01.gstrTanmatu) & "' AND WK.KAISYA_CD = '" & EscapeSqlLiteral(FK01.gstrKaiCd) & "' " & vbCrLf)
 
 
             End With
@@ -425,10 +425,10 @@ Partial Public Class CreditControlTableForm
             DSet = New DataSet
 
             '更新実行
-            RtnCode = CommonGlobals.gcnnMain.ExecuteAdapter(UpdateSql.ToString, DSet, "")
+            RtnCode = FK01.gcnnMain.ExecuteAdapter(UpdateSql.ToString, DSet, "")
 
             Select Case RtnCode
-                Case Com01Err.Nml
+                Case Com01Err.Ok
 
                     '正常時
                     SQL_GetKaikake_C = 0
@@ -493,7 +493,7 @@ Partial Public Class CreditControlTableForm
         ' master's SIHSK_CD because of the filter below.
         SQL.AppendLine("   M42.SIRSK_CD = M64.SIHSK_CD) ")
         SQL.AppendLine("WHERE ")																	'検索条件式
-        SQL.AppendLine(" M42.KAISYA_CD = '" & EscapeSqlLiteral(CommonGlobals.gstrKaiCd) & "' ")
+        SQL.AppendLine(" M42.KAISYA_CD = '" & EscapeSqlLiteral(FK01.gstrKaiCd) & "' ")
         SQL.AppendLine(" AND M42.SIHSK_CD=M42.SIRSK_CD ")
         SirskZan = SQL.ToString
 
@@ -538,17 +538,17 @@ Partial Public Class CreditControlTableForm
                 ' to hold.
                 .AppendLine("D82.TEG_YMD >= '" & EscapeSqlLiteral(txtTegDay.Text) & "' AND ")
                 .AppendLine("D81.DEN_YMD <= '" & EscapeSqlLiteral(txtDenDay.Text) & "' AND ")
-                .AppendLine("D81.KAISYA_CD = '" & EscapeSqlLiteral(CommonGlobals.gstrKaiCd) & "' ")
+                .AppendLine("D81.KAISYA_CD = '" & EscapeSqlLiteral(FK01.gstrKaiCd) & "' ")
                 .AppendLine("GROUP BY M42.SIHSK_CD")
                 .AppendLine(") AS SIT ON ")
                 ' As in the payables update, work rows with no outstanding notes keep their
                 ' previous SITE_KIN.
                 .AppendLine(" SIT.SIHSK_CD = WK.SOUSAI_CD")
                 .AppendLine("WHERE ")
-                .AppendLine(" WK.TANID = '" & EscapeSqlLiteral(CommonGlobals.gstrTanmatu) & "' AND WK.KAISYA_CD = '" & EscapeSqlLiteral(CommonGlobals.gstrKaiCd) & "'")
+                .AppendLine(" WK.TANID = '" & EscapeSqlLiteral(FK01.gstrTanmatu) & "' AND WK.KAISYA_CD = '" & EscapeSqlLiteral(FK01.gstrKaiCd) & "'")
 
                 ' A negative RunSql result sets only PO_ErrMsg and raises nothing.
-                If CommonGlobals.gcnnMain.RunSql(stb.ToString, 0) < 0 Then
+                If FK01.gcnnMain.RunSql(stb.ToString, 0) < 0 Then
                     PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_SITE
 
                 End If

@@ -170,13 +170,13 @@ Partial Public Class CreditControlTableForm
                 .AppendLine("GROUP BY SEQSK_CD ) AS A ON ")
                 .AppendLine(" A.SEQSK_CD = WK.SEQSK_CD ")
                 ' Work rows of other companies or terminals are never touched.
-                .AppendLine(" WHERE WK.KAISYA_CD='" & CommonGlobals.gstrKaiCd & "' ")
-                .AppendLine(" AND WK.TANID = '" & CommonGlobals.gstrTanmatu & "'")
+                .AppendLine(" WHERE WK.KAISYA_CD='" & FK01.gstrKaiCd & "' ")
+                .AppendLine(" AND WK.TANID = '" & FK01.gstrTanmatu & "'")
             End With
 
             'SQL実行
             '取得データを作業テーブルに挿入
-            If CommonGlobals.gcnnMain.RunSql(Sbr_SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(Sbr_SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_MAE
                 Exit Try
             End If
@@ -304,13 +304,13 @@ Partial Public Class CreditControlTableForm
                 .AppendLine("GROUP BY SEQSK_CD ) AS A ON ")
                 .AppendLine(" A.SEQSK_CD = WK.SEQSK_CD ")
 
-                .AppendLine(" WHERE WK.KAISYA_CD='" & CommonGlobals.gstrKaiCd & "' ")
-                .AppendLine(" AND WK.TANID = '" & CommonGlobals.gstrTanmatu & "'")
+                .AppendLine(" WHERE WK.KAISYA_CD='" & FK01.gstrKaiCd & "' ")
+                .AppendLine(" AND WK.TANID = '" & FK01.gstrTanmatu & "'")
             End With
 
             'SQL実行
             '取得データを作業テーブルに挿入
-            If CommonGlobals.gcnnMain.RunSql(Sbr_SQL.ToString, 0) < 0 Then
+            If FK01.gcnnMain.RunSql(Sbr_SQL.ToString, 0) < 0 Then
                 PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_MAE
                 Exit Try
             End If
@@ -367,7 +367,7 @@ Partial Public Class CreditControlTableForm
             ' a trailing AND, so they must stay last. This condition keeps only customers that are
             ' their own billing customer.
             .AppendLine(" M32.SEQSK_CD = M32.TOKSK_CD AND")
-            .AppendLine(" M32.KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "' ")
+            .AppendLine(" M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
         End With
 
@@ -393,13 +393,13 @@ Partial Public Class CreditControlTableForm
                 .AppendFormat("FROM M80_KIJITU " & vbCrLf)
                 .AppendFormat("WHERE " & vbCrLf)
 
-                .AppendFormat("KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "' " & vbCrLf)
+                .AppendFormat("KAISYA_CD = '" & FK01.gstrKaiCd & "' " & vbCrLf)
 
                 .AppendFormat("ORDER BY KIJITU_MAE ")
 
             End With
 
-            If CommonGlobals.gcnnMain.ExecuteAdapter(Sbr_SQL.ToString, _dataSet, "KijituChg") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sbr_SQL.ToString, _dataSet, "KijituChg") < 0 Then
                 PO_ErrMsg = LU52_Const.ERROR_KIJITU
                 Exit Try
 
@@ -453,11 +453,11 @@ Partial Public Class CreditControlTableForm
                 ' The company test sits in the ON clause rather than WHERE, so a work row without
                 ' a customer master row is still returned, with an empty TOKSK_RM.
                 .AppendLine(" M32.TOKSK_CD = WK.SEQSK_CD AND ")
-                .AppendLine(" M32.KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "' ")
+                .AppendLine(" M32.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 .AppendLine("WHERE ")
-                .AppendLine("TANID = '" & CommonGlobals.gstrTanmatu & "' AND")
-                .AppendLine("WK.KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "'")
+                .AppendLine("TANID = '" & FK01.gstrTanmatu & "' AND")
+                .AppendLine("WK.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
 
                 ' The zero filters apply only for output type 1. Any other type returns all of
                 ' this terminal's rows even if a check box is still ticked.
@@ -559,21 +559,21 @@ Partial Public Class CreditControlTableForm
                     .AppendLine(" JIGYOU_CD= '" & CStr(BusinessCombo.SelectedItem.Tag) & "' AND")
 
                 End If
-                .AppendLine(" KAISYA_CD = '" & CommonGlobals.gstrKaiCd & "' ")
+                .AppendLine(" KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 .AppendLine("ORDER BY TOKSK_CD")
 
             End With
             'SQL実行
             '取得データを作業テーブルに挿入
-            If CommonGlobals.gcnnMain.ExecuteAdapter(Sbr_SQL.ToString, _dataSet, "WorkTable") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sbr_SQL.ToString, _dataSet, "WorkTable") < 0 Then
                 PO_ErrMsg = LU52_Const.ERROR_WLU_GET
                 Exit Try
 
             End If
 
             'データセットに取引先を挿入
-            If CommonGlobals.gcnnMain.ExecuteAdapter(Sbr_SQLTok.ToString, _dataSet, "TokskCd") < 0 Then
+            If FK01.gcnnMain.ExecuteAdapter(Sbr_SQLTok.ToString, _dataSet, "TokskCd") < 0 Then
                 PO_ErrMsg = LU52_Const.ERROR_WLU_GET
                 Exit Try
 

@@ -880,7 +880,7 @@ Exit_Block:
             End If
 
             'データベースでトランザクション開始宣言
-            If gcnnMain.BeginTrans <> Com01Def.Com01Err.Success Then
+            If gcnnMain.BeginTrans <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Block
             End If
@@ -982,7 +982,7 @@ Exit_Block:
                         KijituUpDate = -115
                         GoTo Exit_Block
 
-                    ElseIf eErrOut <> Com01Def.Com01Err.Success Then
+                    ElseIf eErrOut <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "期日マスタの更新に失敗しました。"
                         PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("MOTO_KIJITU_MAE").ToString() & "])"
                         GoTo Exit_Block
@@ -1068,7 +1068,7 @@ Exit_Block:
                     KijituAdd = -115
                     GoTo Exit_Block
 
-                ElseIf eErrOut <> Com01Def.Com01Err.Success Then
+                ElseIf eErrOut <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "納入先マスタの追加に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("MOTO_KIJITU_MAE").ToString() & "])"
                     GoTo Exit_Block
@@ -1141,7 +1141,7 @@ Exit_Block:
                     KijituDelet = -115
                     GoTo Exit_Block
 
-                ElseIf eErrOut <> Com01Def.Com01Err.Success Then
+                ElseIf eErrOut <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "期日マスタの削除に失敗しました。"
                     PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("MOTO_KIJITU_MAE").ToString() & "])"
                     GoTo Exit_Block

@@ -19,27 +19,27 @@ Module MDL_LU52_Main
         Get
             ' Each special journal category name is read from the shared global on every access,
             ' not cached.
-            Return CommonGlobals.gstrTOKSK_KBN1
+            Return FK01.gstrTOKSK_KBN1
         End Get
     End Property
     Public ReadOnly Property TokuKbn02() As String
         Get
-            Return CommonGlobals.gstrTOKSK_KBN2
+            Return FK01.gstrTOKSK_KBN2
         End Get
     End Property
     Public ReadOnly Property TokuKbn03() As String
         Get
-            Return CommonGlobals.gstrTOKSK_KBN3
+            Return FK01.gstrTOKSK_KBN3
         End Get
     End Property
     Public ReadOnly Property TokuKbn04() As String
         Get
-            Return CommonGlobals.gstrTOKSK_KBN4
+            Return FK01.gstrTOKSK_KBN4
         End Get
     End Property
     Public ReadOnly Property TokuKbn05() As String
         Get
-            Return CommonGlobals.gstrTOKSK_KBN5
+            Return FK01.gstrTOKSK_KBN5
         End Get
     End Property
 
@@ -53,65 +53,65 @@ Module MDL_LU52_Main
     ''' <summary>共通関数で利用する共通DBクラス </summary>
     Public ReadOnly Property MyDbManager() As DatabaseConnection
         Get
-            Return CommonGlobals.gcnnMain
+            Return FK01.gcnnMain
         End Get
     End Property
 
     ''' <summary>現在動作中のPGID </summary>
     Public Property ProgramId() As String
         Get
-            Return CommonGlobals.gstrPgID
+            Return FK01.gstrPgID
         End Get
         Set(ByVal Value As String)
-            CommonGlobals.gstrPgID = Value
+            FK01.gstrPgID = Value
         End Set
     End Property
 
     Public ReadOnly Property PgParam() As String()
         Get
-            Return CommonGlobals.gstrAddParam
+            Return FK01.gstrAddParam
         End Get
     End Property
 
     ''' <summary>画像ファイルの格納場所</summary>
     Public ReadOnly Property ImgFilePath() As String
         Get
-            Return CommonGlobals.gstrImgDirNm
+            Return FK01.gstrImgDirNm
         End Get
     End Property
 
     ''' <summary>一時ファイルの格納場所</summary>
     Public ReadOnly Property TempFilePath() As String
         Get
-            Return CommonGlobals.gstrMyTmpDirNm
+            Return FK01.gstrMyTmpDirNm
         End Get
     End Property
 
     ''' <summary>帳票設定ファイルの格納場所</summary>
     Public ReadOnly Property XlsFilePath() As String
         Get
-            Return CommonGlobals.gstrXlsDirNm
+            Return FK01.gstrXlsDirNm
         End Get
     End Property
 
     ''' <summary>会社コード</summary>
     Public ReadOnly Property CompanyCode() As String
         Get
-            Return CommonGlobals.gstrKaiCd
+            Return FK01.gstrKaiCd
         End Get
     End Property
 
     ''' <summary> INIファイルのフルパス </summary>
     Public ReadOnly Property IniFilePath() As String
         Get
-            Return CommonGlobals.gstrMyPgIniFullPath
+            Return FK01.gstrMyPgIniFullPath
         End Get
     End Property
 
 
     Public ReadOnly Property DISP_KATABAN() As String
         Get
-            Return CommonGlobals.gstrKIKAKU_TITLE
+            Return FK01.gstrKIKAKU_TITLE
         End Get
     End Property
 
@@ -123,7 +123,7 @@ Module MDL_LU52_Main
         Get
             ' CInt rounds halves to even and throws when the value is not numeric or exceeds the
             ' Integer range.
-            Return CInt(CommonGlobals.gunyKNSK_INIT_JIGYOU)
+            Return CInt(FK01.gunyKNSK_INIT_JIGYOU)
         End Get
     End Property
 
@@ -142,10 +142,10 @@ Module MDL_LU52_Main
     ''' ***********************************************************************************
     Public Property InputTantoJigyoshoCd() As String
         Get
-            Return CommonGlobals.gstrInpJigyou
+            Return FK01.gstrInpJigyou
         End Get
         Set(ByVal Value As String)
-            CommonGlobals.gstrInpJigyou = Value
+            FK01.gstrInpJigyou = Value
         End Set
     End Property
 
@@ -192,7 +192,7 @@ Module MDL_LU52_Main
             'CommonGlobalsの全画面共通の初期処理（接続処理,アドレス項目設定等）
             ProgramId = LU52_Const.CSTR_PG_ID
 
-            Ret = CommonGlobals.FK01_Initialize(True, Msg)
+            Ret = FK01.FK01_Initialize(True, Msg)
 
             If Ret.Equals(LU52_Const.CINT_RET_EXIST) Then
                 ' Settings and search criteria are stored before the main form is constructed.
@@ -200,7 +200,7 @@ Module MDL_LU52_Main
                 '全ユニット出力条件としてDictionaryに格納
                 LU52_Const.MyOutputJyoken = SetInitSerchData()
                 'App起動のログを残す
-                CommonGlobals.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
                 Dim MyForm1 As New CreditControlTableForm
 
                 ' A form whose DialogResult is already Abort after construction is never shown; it
@@ -215,7 +215,7 @@ Module MDL_LU52_Main
 
                 ' Runs only after the main form closes or is disposed; an exception earlier in the
                 ' Try skips it.
-                Call CommonGlobals.FK01_Finalize()
+                Call FK01.FK01_Finalize()
             Else
                 ' On failed initialization only the returned message is shown, and Main returns,
                 ' ending the application.
@@ -303,7 +303,7 @@ Module MDL_LU52_Main
         Dim rtnHT As New Hashtable
         Try
             'INIファイルからプレビュー表示ON/OFFを取得
-            intret = IniFileAccess.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_PREVIEW, strValue)
+            intret = Com05.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_PREVIEW, strValue)
             ' An empty value counts as missing, so the default is used. Values are stored as
             ' strings and are not validated.
             If intret.Equals(LU52_Const.CINT_RET_EXIST) AndAlso strValue <> "" Then
@@ -314,7 +314,7 @@ Module MDL_LU52_Main
             End If
 
             'INIファイルから与信ゼロ出力ON/OFFを取得
-            intret = IniFileAccess.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_YOSIN_ZERO, strValue)
+            intret = Com05.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_YOSIN_ZERO, strValue)
             If intret.Equals(LU52_Const.CINT_RET_EXIST) AndAlso strValue <> "" Then
                 rtnHT.Add(LU52_Const.CSTR_INI_KEY_YOSIN_ZERO, strValue)
             Else
@@ -323,7 +323,7 @@ Module MDL_LU52_Main
             End If
 
             'INIファイルから債権ゼロ出力ON/OFFを取得
-            intret = IniFileAccess.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_SAIKEN_ZERO, strValue)
+            intret = Com05.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_SAIKEN_ZERO, strValue)
             If intret.Equals(LU52_Const.CINT_RET_EXIST) AndAlso strValue <> "" Then
                 rtnHT.Add(LU52_Const.CSTR_INI_KEY_SAIKEN_ZERO, strValue)
             Else
@@ -332,7 +332,7 @@ Module MDL_LU52_Main
             End If
 
             'INIファイルから一括税処理指定ON/OFFを取得
-            intret = IniFileAccess.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_IKKATUZEI, strValue)
+            intret = Com05.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_IKKATUZEI, strValue)
             If intret.Equals(LU52_Const.CINT_RET_EXIST) AndAlso strValue <> "" Then
                 rtnHT.Add(LU52_Const.CSTR_INI_KEY_IKKATUZEI, strValue)
             Else
@@ -341,7 +341,7 @@ Module MDL_LU52_Main
             End If
 
             'INIファイルから出力種別指定ON/OFFを取得
-            intret = IniFileAccess.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_SYUTUTYPE, strValue)
+            intret = Com05.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_KEY_SYUTUTYPE, strValue)
             If intret.Equals(LU52_Const.CINT_RET_EXIST) AndAlso strValue <> "" Then
                 rtnHT.Add(LU52_Const.CSTR_INI_KEY_SYUTUTYPE, strValue)
             Else
@@ -350,7 +350,7 @@ Module MDL_LU52_Main
             End If
 
             'INIファイルからプリンター与信印刷デフォルトを取得
-            intret = IniFileAccess.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_PRINTER_YOSIN, strValue)
+            intret = Com05.Com05_IniGet(IniFilePath, LU52_Const.CSTR_INI_KEY_SECTION_FIXED, LU52_Const.CSTR_INI_PRINTER_YOSIN, strValue)
             ' Same test as the other keys, written with Equals. Defaults overall: preview 1,
             ' printer 1, all others 0.
             If intret.Equals(LU52_Const.CINT_RET_EXIST) AndAlso strValue.Equals(String.Empty) = False Then
@@ -384,7 +384,7 @@ Module MDL_LU52_Main
 
         Try
             ' Looked up by this program's ID with an empty document ID.
-            intret = CommonGlobals.FK01_GetUnyoInfoOne(LU52_Const.CSTR_PG_ID, String.Empty, strKey, strValue, strErr, "", "", "") '運用情報を取得する
+            intret = FK01.FK01_GetUnyoInfoOne(LU52_Const.CSTR_PG_ID, String.Empty, strKey, strValue, strErr, "", "", "") '運用情報を取得する
             If intret.Equals(LU52_Const.CINT_RET_EXIST) = False Then
                 ' A lookup that fails without an error text returns empty silently, so a missing
                 ' key and a stored empty value look the same to callers.
@@ -416,7 +416,7 @@ Module MDL_LU52_Main
             Dim strDocID As String = String.Empty
 
 
-            intret = CommonGlobals.FK01_WriteUnyoInfo(strPgID, strDocID, strKey, strValue, strErr, True, True, "", "", "", "") '運用情報を書込む
+            intret = FK01.FK01_WriteUnyoInfo(strPgID, strDocID, strKey, strValue, strErr, True, True, "", "", "", "") '運用情報を書込む
             ' Returns False only when the write result is not CINT_RET_EXIST; after a caught
             ' exception the message is shown and True is returned.
             If intret.Equals(LU52_Const.CINT_RET_EXIST) = False Then

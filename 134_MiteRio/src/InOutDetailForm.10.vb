@@ -1,5 +1,5 @@
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "プライベート定数"
     'モード定数

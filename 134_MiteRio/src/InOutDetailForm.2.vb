@@ -1,6 +1,6 @@
 Partial Public Class InOutDetailForm
 
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Private m_cellList As New List(Of MovementReportModule.CellDef)
 
@@ -12,7 +12,7 @@ Partial Public Class InOutDetailForm
     Private m_prtJoken As New Text.StringBuilder
     Private m_preKey() As String = {"", "", "", ""}
     Private m_curKey() As String = {"", "", "", ""}
-    Private m_keyNm() As String = {ProductSettings.gstrKaiRyk, "", "", ""}
+    Private m_keyNm() As String = {FK01.gstrKaiRyk, "", "", ""}
 
     Public Sub New()
 
@@ -31,25 +31,25 @@ Partial Public Class InOutDetailForm
             ' A saved Maximized state reopens maximized with no size applied. A saved Minimized
             ' state restores neither state nor size. Only other states apply the stored width,
             ' height and position.
-            If IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) = 0 And strBuf <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strBuf) = 0 And strBuf <> "" Then
                 If (strBuf = CStr(System.Windows.Forms.FormWindowState.Maximized)) Then
                     Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                 ElseIf (strBuf <> CStr(System.Windows.Forms.FormWindowState.Minimized)) Then
-                    If (IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0 And strBuf <> "") Then Me.Width = CInt(strBuf)
-                    If (IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) = 0 And strBuf <> "") Then Me.Height = CInt(strBuf)
-                    If (IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0 And strBuf <> "") Then Me.Top = CInt(strBuf)
-                    If (IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0 And strBuf <> "") Then Me.Left = CInt(strBuf)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strBuf) = 0 And strBuf <> "") Then Me.Width = CInt(strBuf)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strBuf) = 0 And strBuf <> "") Then Me.Height = CInt(strBuf)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strBuf) = 0 And strBuf <> "") Then Me.Top = CInt(strBuf)
+                    If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strBuf) = 0 And strBuf <> "") Then Me.Left = CInt(strBuf)
                 End If
             End If
 
             'プレビュー表示
-            If IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "Preview", strBuf) = 0 And strBuf = "0" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", strBuf) = 0 And strBuf = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
             End If
 
-            MDL_LZ01_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & ProductSettings.gstrPgID & "_" & ProductSettings.gstrPgNm & ".xlsx"
+            MDL_LZ01_Main.m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             '2011/04/20 ADD T02 バックグランド表示
             Me.pnl1.SendToBack()
@@ -63,9 +63,9 @@ Partial Public Class InOutDetailForm
 
             ' Permission is read for the D41 program, the one whose exe path is built next, not
             ' for this screen.
-            If ProductSettings.FK01_GetKengen(C_NSKINP_PGID, ProductSettings.gstrInpMan, _permissionKind, strErr) <> 0 Then Exit Sub
+            If FK01.FK01_GetKengen(C_NSKINP_PGID, FK01.gstrInpMan, _permissionKind, strErr) <> 0 Then Exit Sub
 
-            IniFileHelper.Com05_PathBuild(ProductSettings.gstrExeDirNm, C_NSKINP_EXENAME, m_exePath_NskInp)
+            Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_NSKINP_EXENAME, m_exePath_NskInp)
 
             '20220614 並び順処理追加 子画面 添付ファイル No.1 start
             Dim cbo1 = Me.cboKey1
@@ -96,10 +96,10 @@ Partial Public Class InOutDetailForm
             ' InvariantInfo gives Gregorian digits whatever the user's calendar. For example, May
             ' 2024 gives a start date of "20240501".
             txtInYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-            txtInYmdTo.Text = DateAndSqlFormatter.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtInYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
             txtOutYmdFr.Text = Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
-            txtOutYmdTo.Text = DateAndSqlFormatter.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
+            txtOutYmdTo.Text = Com06.Com06_99toDD(Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
             With cboSyoriKbn
                 .Items.Clear()
@@ -111,7 +111,7 @@ Partial Public Class InOutDetailForm
                 .AddList("棚卸処理", "713")
                 ' This runs after JokenSelectChanged, so it selects from m_Joken as that call left
                 ' it.
-                ComboHelper.FK04_GetComboSelectIndex(cboSyoriKbn, MDL_LZ01_Main.m_Joken.SyoriKbn, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(cboSyoriKbn, MDL_LZ01_Main.m_Joken.SyoriKbn, True, 0, 0)
 
                 txtHinCdFr.Text = MDL_LZ01_Main.m_Joken.HinCdFr
                 txtHinCdFr.CdCheck()
@@ -138,9 +138,9 @@ Partial Public Class InOutDetailForm
 
             ''同一プロセス判定用に使うハンドルとpgidを紐づけてDBに保存。起動中PGは「Z01」に登録
             ''(DB登録後、同一プロセス制御が働く)
-            If ProductSettings.FK01_UpdateActivePG(ProductSettings.gstrPgID, Me.Handle, strErr) < 0 Then Exit Sub
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErr) < 0 Then Exit Sub
 
-            Call ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            Call CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             SubChangeMode(MyMode.Init)
 
@@ -171,27 +171,27 @@ Partial Public Class InOutDetailForm
         End Try
 
         '前回条件名を書き込む
-        Call ProductSettings.FK01_WriteUnyoInfo("LZ01", ProductSettings.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, strErr, True, True, "", "", "", "")
+        Call FK01.FK01_WriteUnyoInfo("LZ01", FK01.gstrInpMan, "ZenkaiJokenNm", cboJoken.SelectedItem.Text, strErr, True, True, "", "", "", "")
 
         'ウィンドウサイズを記憶
-        IniFileHelper.Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
 
         'last size and location
-        IniFileHelper.Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        IniFileHelper.Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        IniFileHelper.Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        IniFileHelper.Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         If Me.chkPreview.Checked Then
-            IniFileHelper.Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            IniFileHelper.Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
     End Sub
 
     Private Sub FRM_LZ01_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' Keys are ignored while a dropdown is open, so F1 does not start a search mid-selection.
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode

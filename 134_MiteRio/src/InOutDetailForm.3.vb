@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '帳票用のセルスタイル設定
 
@@ -226,7 +226,7 @@ Partial Public Class InOutDetailForm
 
             ' Stage 0 is data retrieval and stage 1 is display. They match CountUp(0) and
             ' CountUp(1).
-            MDL_LZ01_Main.m_frmSyori = New ProgressForm(Me, True, New String() {"データ取得中", "データ表示中"})
+            MDL_LZ01_Main.m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             MDL_LZ01_Main.m_frmSyori.SetBarValue(1, 0, 0)
 
             spdMain.Visible = False
@@ -314,7 +314,7 @@ Partial Public Class InOutDetailForm
             spdMain.ActiveSheet.SetActiveCell(0, 0)
             spdMain.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
 
-            ProductSettings.FK01_FncToTopGamen(Me.Handle, ps_ErrMsg)
+            FK01.FK01_FncToTopGamen(Me.Handle, ps_ErrMsg)
 
             ' Clearing the reference here makes the check in Finally skip a second Close.
             MDL_LZ01_Main.m_frmSyori.Close()
@@ -336,7 +336,7 @@ Partial Public Class InOutDetailForm
                 ' This is reached only after an early exit or an error. The inner Try swallows
                 ' close errors so the form is still re-enabled and the message shown.
                 If MDL_LZ01_Main.m_frmSyori IsNot Nothing Then
-                    ProductSettings.FK01_FncToTopGamen(Me.Handle, "")
+                    FK01.FK01_FncToTopGamen(Me.Handle, "")
                     MDL_LZ01_Main.m_frmSyori.Close()
                     MDL_LZ01_Main.m_frmSyori = Nothing
                 End If

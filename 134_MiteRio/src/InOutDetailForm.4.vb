@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     '炭化水素独自定型

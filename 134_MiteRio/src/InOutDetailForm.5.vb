@@ -3,7 +3,7 @@ Imports AdvanceSoftware.VBReport
 Imports FarPoint.Win
 
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     Private Sub spdMain_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMain.CellDoubleClick
         Dim cmdLine As String
@@ -26,7 +26,7 @@ Partial Public Class InOutDetailForm
             If m_Joken.SyukeiGokei Then
                 Exit Sub
             Else
-                If Not (FK01_Kengen_CanEdit(_permissionKind) Or ProductSettings.FK01_Kengen_CanSyokai(_permissionKind)) Then
+                If Not (FK01_Kengen_CanEdit(_permissionKind) Or FK01.FK01_Kengen_CanSyokai(_permissionKind)) Then
                     Exit Sub
                 End If
             End If
@@ -56,7 +56,7 @@ Partial Public Class InOutDetailForm
                 Exit Sub
             End If
             ' Inv from this check means the entry screen is already shown on this terminal.
-            If intFncRtn = CommonDefinitions.Com01Err.Inv Then
+            If intFncRtn = Com01Def.Com01Err.Inv Then
                 MessageBox.Show("入出庫入力画面は表示中です。先に入出庫入力画面を閉じてください", "入出庫明細表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
@@ -92,7 +92,7 @@ Partial Public Class InOutDetailForm
                 Select Case intFncRtn
                     Case 0
                         Exit Do
-                    Case CommonDefinitions.Com01Err.Inv
+                    Case Com01Def.Com01Err.Inv
                         intRows = intRows + 1
                         If intRows > 50 Then
                             Exit Do
@@ -146,8 +146,8 @@ Partial Public Class InOutDetailForm
             strSQL = strSQL & "   HWND <> 0 AND "
             ' Single quotes are doubled so each value is embedded as one SQL string literal.
             strSQL = strSQL & "   PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            strSQL = strSQL & "   TANID = '" & Replace(ProductSettings.gstrTanmatu, "'", "''") & "' AND "
-            strSQL = strSQL & "   KAISYA_CD = '" & Replace(ProductSettings.gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & "   TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            strSQL = strSQL & "   KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
             dsRead = New DataSet
             intFncRtn = gcnnMain.ExecuteAdapter(strSQL, dsRead, "")
 
@@ -155,8 +155,8 @@ Partial Public Class InOutDetailForm
                 PO_ErrMsg = "起動PGテーブルの読み込みに失敗しました。"
                 Exit Try
             End If
-            If intFncRtn = CommonDefinitions.Com01Err.Inv Then
-                ReadPgHandle = CommonDefinitions.Com01Err.Inv
+            If intFncRtn = Com01Def.Com01Err.Inv Then
+                ReadPgHandle = Com01Def.Com01Err.Inv
             Else
                 ReadPgHandle = 0
             End If
@@ -227,7 +227,7 @@ Partial Public Class InOutDetailForm
             frmExport = Nothing
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
 
-            m_frmSyori = New ProgressForm(Me, True, "データ取得中", "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ出力中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' The export fetches its own data, so the conditions are re-read from the controls
@@ -250,7 +250,7 @@ Partial Public Class InOutDetailForm
             End If
             ' Inv from GetExportData is treated as no data. An empty first table is checked
             ' separately below.
-            If intFncRtn = CommonDefinitions.Com01Err.Inv Then
+            If intFncRtn = Com01Def.Com01Err.Inv Then
                 strErrMsg = "出力するデータがありません"
                 Exit Sub
             End If
@@ -335,7 +335,7 @@ Partial Public Class InOutDetailForm
             blnUseWanPrinter = False
             strDefaultPrinterFromWanPrinter = ""
             ' The last-used printer is stored in the ini file under this form's name.
-            IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrinterName)
+            Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", strPrinterName)
             strUsePrinterName = ""
             ' When no usable printer name comes back, the fallback is the default from the check.
             ' With preview on, an empty printer is still allowed.
@@ -408,7 +408,7 @@ Partial Public Class InOutDetailForm
         Try
             PO_ErrMsg = ""
 
-            intFncRtn = IniFileHelper.Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False)
+            intFncRtn = Com05.Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False)
 
             If intFncRtn <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" & vbNewLine & "(" & gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
@@ -418,8 +418,8 @@ Partial Public Class InOutDetailForm
             ' rebuilt.
             m_prtJoken.Length = 0
 
-            m_prtJoken.Append("入庫日: " & DateAndSqlFormatter.Com06_DayFmt(m_Joken.InYmdFr) & "～" & DateAndSqlFormatter.Com06_DayFmt(m_Joken.InYmdTo) & " ")
-            m_prtJoken.Append("出庫日: " & DateAndSqlFormatter.Com06_DayFmt(m_Joken.OutYmdFr) & "～" & DateAndSqlFormatter.Com06_DayFmt(m_Joken.OutYmdTo) & " ")
+            m_prtJoken.Append("入庫日: " & Com06.Com06_DayFmt(m_Joken.InYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.InYmdTo) & " ")
+            m_prtJoken.Append("出庫日: " & Com06.Com06_DayFmt(m_Joken.OutYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.OutYmdTo) & " ")
             If Trim(m_Joken.Key(1)) <> "" Then
                 m_prtJoken.Append(m_Joken.Key(1) & "順 ")
             End If
@@ -432,7 +432,7 @@ Partial Public Class InOutDetailForm
 
             ' On success this progress form is closed here. On failure the caller's Finally closes
             ' it.
-            m_frmSyori = New ProgressForm(Me, True, "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             If m_Joken.SyukeiGokei Then
@@ -663,8 +663,8 @@ Partial Public Class InOutDetailForm
             ' Here each condition ends with a line break, while the printed version separates
             ' conditions with spaces. The sort keys are joined with "、" and followed by one "順".
             m_prtJoken.Length = 0
-            m_prtJoken.AppendLine("入庫日: " & DateAndSqlFormatter.Com06_DayFmt(m_Joken.InYmdFr) & "～" & DateAndSqlFormatter.Com06_DayFmt(m_Joken.InYmdTo) & " ")
-            m_prtJoken.AppendLine("出庫日: " & DateAndSqlFormatter.Com06_DayFmt(m_Joken.OutYmdFr) & "～" & DateAndSqlFormatter.Com06_DayFmt(m_Joken.OutYmdTo) & " ")
+            m_prtJoken.AppendLine("入庫日: " & Com06.Com06_DayFmt(m_Joken.InYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.InYmdTo) & " ")
+            m_prtJoken.AppendLine("出庫日: " & Com06.Com06_DayFmt(m_Joken.OutYmdFr) & "～" & Com06.Com06_DayFmt(m_Joken.OutYmdTo) & " ")
             Dim strOut = ""
             If Trim(m_Joken.Key(1)) <> "" Then
                 strOut = m_Joken.Key(1)

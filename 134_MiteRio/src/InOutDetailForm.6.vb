@@ -170,19 +170,19 @@ Partial Public Class InOutDetailForm
                                         ' receipt date, and 710 shows both; any other type leaves
                                         ' both blank.
                                         If PI_row("DENKU_CD").ToString.Trim = "712" Or PI_row("DENKU_CD").ToString.Trim = "710" Then
-                                            .Cell("**項目", intCellX, intCellY).Value = DateAndSqlFormatter.Com06_DayFmt(DateAndSqlFormatter.Com06_99toDD(CStr(PI_row(cllDef.fieldNm))))
+                                            .Cell("**項目", intCellX, intCellY).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(cllDef.fieldNm))))
                                         Else
                                             .Cell("**項目", intCellX, intCellY).Value = ""
                                         End If
                                     '入庫日付は電区ｺｰﾄﾞ｢711｣｢710｣以外は空白にする
                                     Case "IN_YMD"
                                         If PI_row("DENKU_CD").ToString.Trim = "711" Or PI_row("DENKU_CD").ToString.Trim = "710" Then
-                                            .Cell("**項目", intCellX, intCellY).Value = DateAndSqlFormatter.Com06_DayFmt(DateAndSqlFormatter.Com06_99toDD(CStr(PI_row(cllDef.fieldNm))))
+                                            .Cell("**項目", intCellX, intCellY).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(cllDef.fieldNm))))
                                         Else
                                             .Cell("**項目", intCellX, intCellY).Value = ""
                                         End If
                                     Case Else
-                                        .Cell("**項目", intCellX, intCellY).Value = DateAndSqlFormatter.Com06_DayFmt(DateAndSqlFormatter.Com06_99toDD(CStr(PI_row(cllDef.fieldNm))))
+                                        .Cell("**項目", intCellX, intCellY).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(cllDef.fieldNm))))
                                 End Select
                             Case Else
                                 Select Case cllDef.cellType

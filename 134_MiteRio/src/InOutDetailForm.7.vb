@@ -2,7 +2,7 @@ Option Explicit On
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' 明細部をレポートに設定
@@ -43,9 +43,9 @@ Partial Public Class InOutDetailForm
                 .Cell("**並べ替え３コード", 0, outRow).Value = CStr(PI_row("KEY3_CD"))
                 .Cell("**並べ替え３名称", 0, outRow).Value = CStr(PI_row("KEY3_NM"))
 
-                .Cell("**入庫数量", 0, outRow).Attr.Format = ProductSettings.gstrFmtSurSyosuDisp
+                .Cell("**入庫数量", 0, outRow).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**入庫数量", 0, outRow).Value = PI_row("SUR_NYU")
-                .Cell("**出庫数量", 0, outRow).Attr.Format = ProductSettings.gstrFmtSurSyosuDisp
+                .Cell("**出庫数量", 0, outRow).Attr.Format = FK01.gstrFmtSurSyosuDisp
                 .Cell("**出庫数量", 0, outRow).Value = PI_row("SUR_SYU")
                 ' Amounts use a fixed format, e.g. 1234567 shows as 1,234,567.
                 .Cell("**入庫金額", 0, outRow).Attr.Format = "#,##0"

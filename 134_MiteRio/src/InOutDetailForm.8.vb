@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
     '訂正 20080827
 #Region "データグリッド表示関連"
     '月計データ追加（エクスポート項目設定出現）00 2010/09/29
@@ -293,7 +293,7 @@ Partial Public Class InOutDetailForm
         typExpCol = New ExportColumnDefs.gtypExpCol
         ' The header text comes from ProductSettings, so the spreadsheet column title follows that
         ' setting rather than a fixed label.
-        typExpCol.JpnColNm = ProductSettings.gstrKIKAKU_TITLE
+        typExpCol.JpnColNm = FK01.gstrKIKAKU_TITLE
         typExpCol.SqlColNm = "B.KIKAKU "
         typExpCol.SaveColNm = "KIKAKU"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -321,7 +321,7 @@ Partial Public Class InOutDetailForm
         typExpCol = New ExportColumnDefs.gtypExpCol
         ' All six category code and name pairs take their header text from the ProductSettings
         ' labels plus a fixed suffix.
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR1 & "コード"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR1 & "コード"
         typExpCol.SqlColNm = "HN.HIN_BNR_CD1 "
         typExpCol.SaveColNm = "HIN_BNR_CD1"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -329,7 +329,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類1名
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR1 & "名"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR1 & "名"
         ' Names fall back to an empty string when the category lookup has no match, so the cell is
         ' blank rather than NULL.
         typExpCol.SqlColNm = "IsNull(HNB1.HIN_BNR_NM, '') AS HIN_BNR_NM1 "
@@ -339,7 +339,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類2コード
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR2 & "コード"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR2 & "コード"
         typExpCol.SqlColNm = "HN.HIN_BNR_CD2 "
         typExpCol.SaveColNm = "HIN_BNR_CD2"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -347,7 +347,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類2名
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR2 & "名"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR2 & "名"
         typExpCol.SqlColNm = "IsNull(HNB2.HIN_BNR_NM, '') AS HIN_BNR_NM2 "
         typExpCol.SaveColNm = "HIN_BNR_NM2"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -355,7 +355,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類3コード
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR3 & "コード"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR3 & "コード"
         typExpCol.SqlColNm = "HN.HIN_BNR_CD3 "
         typExpCol.SaveColNm = "HIN_BNR_CD3"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -363,7 +363,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類3名
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR3 & "名"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR3 & "名"
         typExpCol.SqlColNm = "IsNull(HNB3.HIN_BNR_NM, '') AS HIN_BNR_NM3 "
         typExpCol.SaveColNm = "HIN_BNR_NM3"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -371,7 +371,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類4コード
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR4 & "コード"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR4 & "コード"
         typExpCol.SqlColNm = "HN.HIN_BNR_CD4 "
         typExpCol.SaveColNm = "HIN_BNR_CD4"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -379,7 +379,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類4名
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR4 & "名"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR4 & "名"
         typExpCol.SqlColNm = "IsNull(HNB4.HIN_BNR_NM, '') AS HIN_BNR_NM4 "
         typExpCol.SaveColNm = "HIN_BNR_NM4"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -387,7 +387,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類5コード
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR5 & "コード"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR5 & "コード"
         typExpCol.SqlColNm = "HN.HIN_BNR_CD5 "
         typExpCol.SaveColNm = "HIN_BNR_CD5"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -395,7 +395,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類5名
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR5 & "名"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR5 & "名"
         typExpCol.SqlColNm = "IsNull(HNB5.HIN_BNR_NM, '') AS HIN_BNR_NM5 "
         typExpCol.SaveColNm = "HIN_BNR_NM5"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -403,7 +403,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類6コード
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR6 & "コード"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR6 & "コード"
         typExpCol.SqlColNm = "HN.HIN_BNR_CD6 "
         typExpCol.SaveColNm = "HIN_BNR_CD6"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -411,7 +411,7 @@ Partial Public Class InOutDetailForm
 
         '品番分類6名
         typExpCol = New ExportColumnDefs.gtypExpCol
-        typExpCol.JpnColNm = ProductSettings.gstrHIN_BNR6 & "名"
+        typExpCol.JpnColNm = FK01.gstrHIN_BNR6 & "名"
         typExpCol.SqlColNm = "IsNull(HNB6.HIN_BNR_NM, '') AS HIN_BNR_NM6 "
         typExpCol.SaveColNm = "HIN_BNR_NM6"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -438,7 +438,7 @@ Partial Public Class InOutDetailForm
 
 
         '入数
-        If ProductSettings.gunyUSE_IRISU_CASE = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
             '-----入数
             typExpCol = New ExportColumnDefs.gtypExpCol
             typExpCol.JpnColNm = "入数"
@@ -474,8 +474,8 @@ Partial Public Class InOutDetailForm
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
         ' The number format and decimal places come from the quantity display settings, so the
         ' export uses the same decimals as the screen.
-        typExpCol.FormatStr = ProductSettings.gstrFmtSurSyosuDisp
-        typExpCol.SyosuKeta = ProductSettings.gKetaSUR_SYOSU_DISP '2017.02.07 数量小数桁対応
+        typExpCol.FormatStr = FK01.gstrFmtSurSyosuDisp
+        typExpCol.SyosuKeta = FK01.gKetaSUR_SYOSU_DISP '2017.02.07 数量小数桁対応
         ExportColumnDefs.gusrFK12_ColEdit.Add(typExpCol)
 
         '重量（出庫）
@@ -489,8 +489,8 @@ Partial Public Class InOutDetailForm
                               "END) AS JUR_SYU "
         typExpCol.SaveColNm = "JUR_SYU"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-        typExpCol.FormatStr = ProductSettings.gstrFmtJurSyosuDisp
-        typExpCol.SyosuKeta = ProductSettings.gKetaJUR_SYOSU_DISP '2017.02.07 数量小数桁対応
+        typExpCol.FormatStr = FK01.gstrFmtJurSyosuDisp
+        typExpCol.SyosuKeta = FK01.gKetaJUR_SYOSU_DISP '2017.02.07 数量小数桁対応
         ExportColumnDefs.gusrFK12_ColEdit.Add(typExpCol)
 
         '数量（入庫）
@@ -506,8 +506,8 @@ Partial Public Class InOutDetailForm
                              "END) AS SUR_NYU "
         typExpCol.SaveColNm = "SUR_NYU"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-        typExpCol.FormatStr = ProductSettings.gstrFmtSurSyosuDisp
-        typExpCol.SyosuKeta = ProductSettings.gKetaSUR_SYOSU_DISP '2017.02.07 数量小数桁対応
+        typExpCol.FormatStr = FK01.gstrFmtSurSyosuDisp
+        typExpCol.SyosuKeta = FK01.gKetaSUR_SYOSU_DISP '2017.02.07 数量小数桁対応
         ExportColumnDefs.gusrFK12_ColEdit.Add(typExpCol)
 
         '重量（入庫）
@@ -521,8 +521,8 @@ Partial Public Class InOutDetailForm
                              "END) AS SUR_JUR "
         typExpCol.SaveColNm = "JUR_NYU"
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-        typExpCol.FormatStr = ProductSettings.gstrFmtJurSyosuDisp
-        typExpCol.SyosuKeta = ProductSettings.gKetaJUR_SYOSU_DISP '2017.02.07 数量小数桁対応
+        typExpCol.FormatStr = FK01.gstrFmtJurSyosuDisp
+        typExpCol.SyosuKeta = FK01.gKetaJUR_SYOSU_DISP '2017.02.07 数量小数桁対応
         ExportColumnDefs.gusrFK12_ColEdit.Add(typExpCol)
 
         '単位名
@@ -541,8 +541,8 @@ Partial Public Class InOutDetailForm
         typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
         ' Decimal places for the unit price come from their own setting, separate from the
         ' quantity and weight settings.
-        typExpCol.FormatStr = ProductSettings.gstrFmtTankaSyosuDisp
-        typExpCol.SyosuKeta = ProductSettings.gKetaTANKA_SYOSU_DISP
+        typExpCol.FormatStr = FK01.gstrFmtTankaSyosuDisp
+        typExpCol.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
         ExportColumnDefs.gusrFK12_ColEdit.Add(typExpCol)
 
         '金額
@@ -599,9 +599,9 @@ Partial Public Class InOutDetailForm
 
         '商品区分追加 2010.04.26
         '商品区分1
-        If ProductSettings.gstrHIN_KBN1 <> "" Then
+        If FK01.gstrHIN_KBN1 <> "" Then
             typExpCol = New ExportColumnDefs.gtypExpCol
-            typExpCol.JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN1
+            typExpCol.JpnColNm = "商品区分." & FK01.gstrHIN_KBN1
             typExpCol.SqlColNm = "HN.HIN_KBN1 "
             typExpCol.SaveColNm = "HIN_KBN1"
             typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -609,9 +609,9 @@ Partial Public Class InOutDetailForm
         End If
 
         '商品区分2
-        If ProductSettings.gstrHIN_KBN2 <> "" Then
+        If FK01.gstrHIN_KBN2 <> "" Then
             typExpCol = New ExportColumnDefs.gtypExpCol
-            typExpCol.JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN2
+            typExpCol.JpnColNm = "商品区分." & FK01.gstrHIN_KBN2
             typExpCol.SqlColNm = "HN.HIN_KBN2 "
             typExpCol.SaveColNm = "HIN_KBN2"
             typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -619,9 +619,9 @@ Partial Public Class InOutDetailForm
         End If
 
         '商品区分3
-        If ProductSettings.gstrHIN_KBN3 <> "" Then
+        If FK01.gstrHIN_KBN3 <> "" Then
             typExpCol = New ExportColumnDefs.gtypExpCol
-            typExpCol.JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN3
+            typExpCol.JpnColNm = "商品区分." & FK01.gstrHIN_KBN3
             typExpCol.SqlColNm = "HN.HIN_KBN3 "
             typExpCol.SaveColNm = "HIN_KBN3"
             typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -629,9 +629,9 @@ Partial Public Class InOutDetailForm
         End If
 
         '商品区分4
-        If ProductSettings.gstrHIN_KBN4 <> "" Then
+        If FK01.gstrHIN_KBN4 <> "" Then
             typExpCol = New ExportColumnDefs.gtypExpCol
-            typExpCol.JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN4
+            typExpCol.JpnColNm = "商品区分." & FK01.gstrHIN_KBN4
             typExpCol.SqlColNm = "HN.HIN_KBN4 "
             typExpCol.SaveColNm = "HIN_KBN4"
             typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -639,9 +639,9 @@ Partial Public Class InOutDetailForm
         End If
 
         '商品区分5
-        If ProductSettings.gstrHIN_KBN5 <> "" Then
+        If FK01.gstrHIN_KBN5 <> "" Then
             typExpCol = New ExportColumnDefs.gtypExpCol
-            typExpCol.JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN5
+            typExpCol.JpnColNm = "商品区分." & FK01.gstrHIN_KBN5
             typExpCol.SqlColNm = "HN.HIN_KBN5 "
             typExpCol.SaveColNm = "HIN_KBN5"
             typExpCol.XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText

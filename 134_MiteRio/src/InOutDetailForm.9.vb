@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     '==================================================================
     ' 【機能】EXCELエクスポート項目設定（ピボット用）
@@ -213,7 +213,7 @@ Partial Public Class InOutDetailForm
 
         typCol = Nothing
         With typCol
-            .JpnColNm = ProductSettings.gstrKIKAKU_TITLE
+            .JpnColNm = FK01.gstrKIKAKU_TITLE
             .SqlColNm = "B.KIKAKU "
             .SaveColNm = "KIKAKU"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -245,7 +245,7 @@ Partial Public Class InOutDetailForm
         With typCol
             ' The header text is built from the configured classification label, for example label
             ' X gives "Xｺｰﾄﾞ・X名".
-            .JpnColNm = ProductSettings.gstrHIN_BNR1 & "ｺｰﾄﾞ・" & ProductSettings.gstrHIN_BNR1 & "名"
+            .JpnColNm = FK01.gstrHIN_BNR1 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR1 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD1 + ' ' + IsNull(HNB1.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM1 "
             .SaveColNm = "HIN_BNR_CD_NM1"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -254,7 +254,7 @@ Partial Public Class InOutDetailForm
         '商品分類ｺｰﾄﾞ2
         typCol = Nothing
         With typCol
-            .JpnColNm = ProductSettings.gstrHIN_BNR2 & "ｺｰﾄﾞ・" & ProductSettings.gstrHIN_BNR2 & "名"
+            .JpnColNm = FK01.gstrHIN_BNR2 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR2 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD2 + ' ' + IsNull(HNB2.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM2 "
             .SaveColNm = "HIN_BNR_CD_NM2"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -263,7 +263,7 @@ Partial Public Class InOutDetailForm
         '商品分類ｺｰﾄﾞ3
         typCol = Nothing
         With typCol
-            .JpnColNm = ProductSettings.gstrHIN_BNR3 & "ｺｰﾄﾞ・" & ProductSettings.gstrHIN_BNR3 & "名"
+            .JpnColNm = FK01.gstrHIN_BNR3 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR3 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD3 + ' ' + IsNull(HNB3.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM3 "
             .SaveColNm = "HIN_BNR_CD_NM3"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -272,7 +272,7 @@ Partial Public Class InOutDetailForm
         '商品分類ｺｰﾄﾞ4
         typCol = Nothing
         With typCol
-            .JpnColNm = ProductSettings.gstrHIN_BNR4 & "ｺｰﾄﾞ・" & ProductSettings.gstrHIN_BNR4 & "名"
+            .JpnColNm = FK01.gstrHIN_BNR4 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR4 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD4 + ' ' + IsNull(HNB4.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM4 "
             .SaveColNm = "HIN_BNR_CD_NM4"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -281,7 +281,7 @@ Partial Public Class InOutDetailForm
         '商品分類ｺｰﾄﾞ5
         typCol = Nothing
         With typCol
-            .JpnColNm = ProductSettings.gstrHIN_BNR5 & "ｺｰﾄﾞ・" & ProductSettings.gstrHIN_BNR5 & "名"
+            .JpnColNm = FK01.gstrHIN_BNR5 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR5 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD5 + ' ' + IsNull(HNB5.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM5 "
             .SaveColNm = "HIN_BNR_CD_NM5"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -290,7 +290,7 @@ Partial Public Class InOutDetailForm
         '商品分類ｺｰﾄﾞ6
         typCol = Nothing
         With typCol
-            .JpnColNm = ProductSettings.gstrHIN_BNR6 & "ｺｰﾄﾞ・" & ProductSettings.gstrHIN_BNR6 & "名"
+            .JpnColNm = FK01.gstrHIN_BNR6 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR6 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD6 + ' ' + IsNull(HNB6.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM6 "
             .SaveColNm = "HIN_BNR_CD_NM6"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -322,7 +322,7 @@ Partial Public Class InOutDetailForm
 
         ' These two columns exist only when the setting is Ari. Every later column therefore
         ' shifts by two positions depending on configuration.
-        If ProductSettings.gunyUSE_IRISU_CASE = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
 
             typCol = Nothing
             With typCol
@@ -356,8 +356,8 @@ Partial Public Class InOutDetailForm
             .SqlColNm = "(CASE B.DENKU_CD WHEN '711' THEN Null ELSE B.SUR END) AS SUR_SYU "
             .SaveColNm = "SUR_SYU"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-            .FormatStr = ProductSettings.gstrFmtSurSyosuDisp
-            .SyosuKeta = ProductSettings.gKetaSUR_SYOSU_DISP
+            .FormatStr = FK01.gstrFmtSurSyosuDisp
+            .SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         End With
         ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
         '重量
@@ -367,8 +367,8 @@ Partial Public Class InOutDetailForm
             .SqlColNm = "(CASE B.DENKU_CD WHEN '711' THEN Null ELSE B.JUR END) AS JUR_SYU "
             .SaveColNm = "JUR_SYU"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-            .FormatStr = ProductSettings.gstrFmtJurSyosuDisp
-            .SyosuKeta = ProductSettings.gKetaJUR_SYOSU_DISP
+            .FormatStr = FK01.gstrFmtJurSyosuDisp
+            .SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
         End With
         ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
         'ピボットエクセルのエクスポート数量
@@ -381,8 +381,8 @@ Partial Public Class InOutDetailForm
             .SqlColNm = "(CASE B.DENKU_CD WHEN '710' THEN B.SUR WHEN '711' THEN B.SUR ELSE Null END) AS SUR_NYU "
             .SaveColNm = "SUR_NYU"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-            .FormatStr = ProductSettings.gstrFmtSurSyosuDisp
-            .SyosuKeta = ProductSettings.gKetaSUR_SYOSU_DISP
+            .FormatStr = FK01.gstrFmtSurSyosuDisp
+            .SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         End With
         ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
         'ピボットエクセルのエクスポート重量
@@ -392,8 +392,8 @@ Partial Public Class InOutDetailForm
             .SqlColNm = "(CASE B.DENKU_CD WHEN '710' THEN B.JUR WHEN '711' THEN B.JUR ELSE Null END) AS SUR_JUR "
             .SaveColNm = "JUR_NYU"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-            .FormatStr = ProductSettings.gstrFmtJurSyosuDisp
-            .SyosuKeta = ProductSettings.gKetaJUR_SYOSU_DISP
+            .FormatStr = FK01.gstrFmtJurSyosuDisp
+            .SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
         End With
         ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
 
@@ -412,8 +412,8 @@ Partial Public Class InOutDetailForm
             .SqlColNm = "B.TANKA "
             .SaveColNm = "TANKA"
             .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
-            .FormatStr = ProductSettings.gstrFmtTankaSyosuDisp
-            .SyosuKeta = ProductSettings.gKetaTANKA_SYOSU_DISP
+            .FormatStr = FK01.gstrFmtTankaSyosuDisp
+            .SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
         End With
         ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
 
@@ -478,50 +478,50 @@ Partial Public Class InOutDetailForm
 
         ' Each product category column is added only when its label is set, so the column count
         ' depends on configuration.
-        If ProductSettings.gstrHIN_KBN1 <> "" Then
+        If FK01.gstrHIN_KBN1 <> "" Then
             typCol = Nothing
             With typCol
-                .JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN1
+                .JpnColNm = "商品区分." & FK01.gstrHIN_KBN1
                 .SqlColNm = "HN.HIN_KBN1 "
                 .SaveColNm = "HIN_KBN1"
                 .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
             End With
             ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
         End If
-        If ProductSettings.gstrHIN_KBN2 <> "" Then
+        If FK01.gstrHIN_KBN2 <> "" Then
             typCol = Nothing
             With typCol
-                .JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN2
+                .JpnColNm = "商品区分." & FK01.gstrHIN_KBN2
                 .SqlColNm = "HN.HIN_KBN2 "
                 .SaveColNm = "HIN_KBN2"
                 .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
             End With
             ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
         End If
-        If ProductSettings.gstrHIN_KBN3 <> "" Then
+        If FK01.gstrHIN_KBN3 <> "" Then
             typCol = Nothing
             With typCol
-                .JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN3
+                .JpnColNm = "商品区分." & FK01.gstrHIN_KBN3
                 .SqlColNm = "HN.HIN_KBN3 "
                 .SaveColNm = "HIN_KBN3"
                 .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
             End With
             ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
         End If
-        If ProductSettings.gstrHIN_KBN4 <> "" Then
+        If FK01.gstrHIN_KBN4 <> "" Then
             typCol = Nothing
             With typCol
-                .JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN4
+                .JpnColNm = "商品区分." & FK01.gstrHIN_KBN4
                 .SqlColNm = "HN.HIN_KBN4 "
                 .SaveColNm = "HIN_KBN4"
                 .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
             End With
             ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
         End If
-        If ProductSettings.gstrHIN_KBN5 <> "" Then
+        If FK01.gstrHIN_KBN5 <> "" Then
             typCol = Nothing
             With typCol
-                .JpnColNm = "商品区分." & ProductSettings.gstrHIN_KBN5
+                .JpnColNm = "商品区分." & FK01.gstrHIN_KBN5
                 .SqlColNm = "HN.HIN_KBN5 "
                 .SaveColNm = "HIN_KBN5"
                 .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
@@ -754,7 +754,7 @@ Partial Public Class InOutDetailForm
             For lngCol = 1 To Me.spdMain.ActiveSheet.ColumnCount - 1
 
                 'ワークシートの列幅情報を保存します。
-                Call Com05_IniSet(ProductSettings.gstrMyPgIniFullPath, "入出庫明細表_" & m_Joken.JokenNm & "_幅", CStr(lngCol - 1), Me.spdMain.ActiveSheet.Columns(lngCol).Width.ToString())
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, "入出庫明細表_" & m_Joken.JokenNm & "_幅", CStr(lngCol - 1), Me.spdMain.ActiveSheet.Columns(lngCol).Width.ToString())
 
             Next lngCol
 

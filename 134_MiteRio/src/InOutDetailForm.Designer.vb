@@ -1,5 +1,5 @@
 Partial Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。
     'Windows フォーム デザイナーを使用して変更できます。  
@@ -10,21 +10,21 @@ Partial Class InOutDetailForm
         Me.components = New System.ComponentModel.Container()
         Dim cultureInfo1 As System.Globalization.CultureInfo = New System.Globalization.CultureInfo("ja-JP", False)
         Me.Panel1 = New System.Windows.Forms.Panel()
-        Me.cboJoken = New LornefenControls.Ctl_GcColorCombo(Me.components)
-        Me.cboSyoriKbn = New LornefenControls.Ctl_GcColorCombo(Me.components)
+        Me.cboJoken = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboSyoriKbn = New MiteRio.Ctl_GcColorCombo(Me.components)
         Me.Label5 = New System.Windows.Forms.Label()
-        Me.txtHinCdFr = New LornefenControls.Ctl_GcCdBox(Me.components)
+        Me.txtHinCdFr = New MiteRio.Ctl_GcCdBox(Me.components)
         Me.Label9 = New System.Windows.Forms.Label()
-        Me.chkPreview = New LornefenControls.Ctl_ColorCheck()
+        Me.chkPreview = New MiteRio.Ctl_ColorCheck()
         Me.btnSyosai = New System.Windows.Forms.Button()
         Me.btnSearch = New System.Windows.Forms.Button()
-        Me.txtOutYmdTo = New LornefenControls.Ctl_GcColorDate(Me.components)
-        Me.txtInYmdTo = New LornefenControls.Ctl_GcColorDate(Me.components)
-        Me.txtOutYmdFr = New LornefenControls.Ctl_GcColorDate(Me.components)
-        Me.txtInYmdFr = New LornefenControls.Ctl_GcColorDate(Me.components)
-        Me.cboKey3 = New LornefenControls.Ctl_GcColorCombo(Me.components)
-        Me.cboKey2 = New LornefenControls.Ctl_GcColorCombo(Me.components)
-        Me.cboKey1 = New LornefenControls.Ctl_GcColorCombo(Me.components)
+        Me.txtOutYmdTo = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.txtInYmdTo = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.txtOutYmdFr = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.txtInYmdFr = New MiteRio.Ctl_GcColorDate(Me.components)
+        Me.cboKey3 = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboKey2 = New MiteRio.Ctl_GcColorCombo(Me.components)
+        Me.cboKey1 = New MiteRio.Ctl_GcColorCombo(Me.components)
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -192,7 +192,7 @@ Partial Class InOutDetailForm
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
         Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCdFr.orgTargetMaster = LornefenControls.Ctl_GcCdBox.CdBoxMstType.Hin
+        Me.txtHinCdFr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdFr.TabIndex = 1
         Me.txtHinCdFr.Text = "12345678901234"

@@ -18,7 +18,7 @@ Imports MiteRio.MovementReportModule.MyStr
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class InOutDetailForm
-    Inherits BaseReportForm
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -60,7 +60,7 @@ Module MDL_LZ01_Main
     '----------------------------------------------------'
     ' 画面内で使用する情報                               '
     '----------------------------------------------------'
-    Public m_frmSyori As ProgressForm = Nothing                                 'コンボボックス等が設定されたフォーム
+    Public m_frmSyori As FRM_COM09_001 = Nothing                                 'コンボボックス等が設定されたフォーム
 
     Public Const C_USER_JOKEN_MAX As Integer = 20
 
@@ -130,7 +130,7 @@ Module MDL_LZ01_Main
         ''' 運用情報config項目からコピー
         ''' </summary>
         ''' <param name="PI_Unyo">運用情報config項目</param>
-        Public Sub CopyItem(ByRef PI_Unyo As ProductSettings.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
 
             Me.TAN_CD = PI_Unyo.TAN_CD
             Me.PGID = PI_Unyo.PGID
@@ -205,10 +205,10 @@ Module MDL_LZ01_Main
                 Call Application.EnableVisualStyles()
                 Call Application.SetCompatibleTextRenderingDefault(False)
 
-                ProductSettings.gstrPgID = ProgramId
+                FK01.gstrPgID = ProgramId
 
                 '初期処理呼び出し
-                If ProductSettings.FK01_Initialize(True, strError) <> 0 Then
+                If FK01.FK01_Initialize(True, strError) <> 0 Then
                     ' Leaving here skips FK01_Finalize; the text returned in strError is shown in
                     ' Finally.
                     Exit Try
@@ -227,7 +227,7 @@ Module MDL_LZ01_Main
                 End Using
 
                 '終了処理呼び出し
-                Call ProductSettings.FK01_Finalize()
+                Call FK01.FK01_Finalize()
             End If
 
         Catch ex As Exception

@@ -1153,7 +1153,7 @@ Module MovementReportModule
         Dim ret As Integer = -255
         Dim jokenRet As Integer
         Dim sb As StringBuilder = New StringBuilder
-        Dim err As CommonDefinitions.Com01Err
+        Dim err As Com01Def.Com01Err
         Dim ds As DataSet = Nothing
         Dim KeyNm As List(Of String) = New List(Of String)  'デフォルト抽出条件レコードキー
         Dim jokenTtl As List(Of String) = New List(Of String) '抽出条件項目名
@@ -1327,7 +1327,7 @@ Module MovementReportModule
 
                 ' The update comes first. When it changes anything other than exactly one row, a
                 ' new row is inserted.
-                If err = CommonDefinitions.Com01Err.Ok And RecUpdCnt <> 1 Then
+                If err = Com01Def.Com01Err.Ok And RecUpdCnt <> 1 Then
                     sb.Length = 0
                     'データがINSERTされていない
                     sb.AppendLine("INSERT INTO C15_UNYO ")
@@ -1350,12 +1350,12 @@ Module MovementReportModule
                     sb.AppendLine(")")
 
                     err = gcnnMain.RunSql(sb.ToString, 0)
-                    If err <> CommonDefinitions.Com01Err.Ok Then
+                    If err <> Com01Def.Com01Err.Ok Then
                         PO_ErrMsg = "運用設定マスタの追加に失敗しました。"
                         Exit Try
                     End If
 
-                ElseIf err <> CommonDefinitions.Com01Err.Ok Then
+                ElseIf err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
                     Exit Try
                 End If

@@ -127,14 +127,14 @@ Partial Public Class SlipSearchForm
 
             ' This helper reports failure with a negative value, unlike the other steps, which
             ' treat any nonzero value as failure.
-            If ComboHelper.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then
+            If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then
                 Exit Try
             End If
 
             ' The default start date is the first day of the previous month by server time, stored
             ' as yyyyMMdd. For example, a server date in mid-March gives the 1st of February of
             ' the same year, and any January date gives the 1st of December of the prior year.
-            m_sSearchYmd_1_Def = Format(CDate(ProductSettings.gcnnMain.GetSvrTime(False)), "yyyy/MM") & "/01"
+            m_sSearchYmd_1_Def = Format(CDate(FK01.gcnnMain.GetSvrTime(False)), "yyyy/MM") & "/01"
             m_sSearchYmd_1_Def = Format(DateAdd("m", -1, CDate(m_sSearchYmd_1_Def)), "yyyyMMdd")
             m_sSearchYmd_2_Def = ""
             InitJoken()
@@ -147,7 +147,7 @@ Partial Public Class SlipSearchForm
 
             ' When log data is not permitted, both the include/exclude choice and the log column
             ' are hidden.
-            If m_InitialCond.Default_LogData = AppDefinitions.genmKyokaKbn.Fuka Then
+            If m_InitialCond.Default_LogData = FKDef.genmKyokaKbn.Fuka Then
                 'ログデータ選択
                 lblLogData_Title.Visible = False
                 With pnlLogData
@@ -221,7 +221,7 @@ Partial Public Class SlipSearchForm
             DispJoken2(m_IsDispJoken2)
 
             '画面位置 初期位置
-            If IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sVal) = 0 AndAlso IsNumeric(sVal) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", sVal) = 0 AndAlso IsNumeric(sVal) Then
                 ' A saved minimized state is not restored. The form is placed at the top right
                 ' instead, as when no state is saved.
                 Select Case CInt(sVal)
@@ -232,19 +232,19 @@ Partial Public Class SlipSearchForm
                     ' For the normal state, each saved position and size value is applied only if
                     ' it was read and is numeric. Missing values keep the designer default.
                     Case Else
-                        If IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sVal) = 0 AndAlso IsNumeric(sVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", sVal) = 0 AndAlso IsNumeric(sVal) Then
                             Me.Left = CInt(sVal)
                         End If
 
-                        If IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sVal) = 0 AndAlso IsNumeric(sVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", sVal) = 0 AndAlso IsNumeric(sVal) Then
                             Me.Top = CInt(sVal)
                         End If
 
-                        If IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sVal) = 0 AndAlso IsNumeric(sVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", sVal) = 0 AndAlso IsNumeric(sVal) Then
                             Me.Width = CInt(sVal)
                         End If
 
-                        If IniFileHelper.Com05_IniGet(ProductSettings.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sVal) = 0 AndAlso IsNumeric(sVal) Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", sVal) = 0 AndAlso IsNumeric(sVal) Then
                             Me.Height = CInt(sVal)
                         End If
                 End Select
@@ -252,7 +252,7 @@ Partial Public Class SlipSearchForm
                 Com09.COM09_LocateForm(Me, Com09.Com09_PosH.Right, Com09.Com09_PosV.Top)
             End If
 
-            If ProductSettings.gunyDENPYO_KENSAKU_INIT_ON = AppDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyDENPYO_KENSAKU_INIT_ON = FKDef.genmKyokaKbn.Ari Then
                 '起動時の検索処理
                 SearchData(False)
             End If
@@ -261,7 +261,7 @@ Partial Public Class SlipSearchForm
             ' result set exist. Otherwise it falls back to the auto-search setting.
             If m_sSql <> "" AndAlso (m_ds IsNot Nothing) Then
                 SearchData(True)
-            ElseIf ProductSettings.gunyDENPYO_KENSAKU_INIT_ON = AppDefinitions.genmKyokaKbn.Ari Then
+            ElseIf FK01.gunyDENPYO_KENSAKU_INIT_ON = FKDef.genmKyokaKbn.Ari Then
                 '起動時の検索処理
                 SearchData(False)
             End If

@@ -115,12 +115,12 @@ Partial Public Class SlipSearchForm
             ' Errors here are caught and ignored, so disposal carries on.
             If m_sIniSectionNm <> "" Then
                 Call SaveColWidth()
-                Call Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", CInt(WindowState))
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "WindowState", CInt(WindowState))
 
-                Call Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", Left)
-                Call Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", Top)
-                Call Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", Width)
-                Call Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", Height)
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenLeft", Left)
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenTop", Top)
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenWidth", Width)
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "GamenHeight", Height)
             End If
         Catch ex As Exception
         End Try
@@ -145,7 +145,7 @@ Partial Public Class SlipSearchForm
     Private Sub cboUnEditableFirstBlank_KeyDown(sender As Object, e As KeyEventArgs) _
             Handles cboJigyou.KeyDown, cboNskKbn.KeyDown
 
-        If ControlDefaults.GetCustomControlIsDroppedDown(sender) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             '編集できない空白選択できるコンボ
             'ドロップダウンしていない場合
             Select Case e.KeyCode
@@ -264,7 +264,7 @@ Partial Public Class SlipSearchForm
     End Sub
 
     Private Sub txtInpmanCd_KeyDown(sender As Object, e As KeyEventArgs) Handles txtInpmanCd.KeyDown
-        If ControlDefaults.GetCustomControlIsDroppedDown(sender) = False Then
+        If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             'ドロップダウンしていない場合
             Select Case e.KeyCode
                 Case Keys.Enter
@@ -465,7 +465,7 @@ Partial Public Class SlipSearchForm
                             ' renaming a member loses its saved width. A width is applied only
                             ' when the read returns 0, the value is numeric and it is at least 5.
                             ' Hidden columns keep their current width.
-                            If Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, WarehouseSlipLookup.colIdx_FK03Nsk).ToString(), sData) = 0 _
+                            If Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, WarehouseSlipLookup.colIdx_FK03Nsk).ToString(), sData) = 0 _
                             AndAlso IsNumeric(sData) AndAlso CInt(sData) >= 5 Then
                                 .Width = CInt(sData)
                             End If
@@ -495,7 +495,7 @@ Partial Public Class SlipSearchForm
                 ' All 12 columns are written, hidden ones too. There is no Try here, so an error
                 ' reaches the Disposed handler, which ignores it and skips the window values after
                 ' it.
-                Call Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, WarehouseSlipLookup.colIdx_FK03Nsk).ToString(), CStr(.Columns(nColIdx).Width))
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, WarehouseSlipLookup.colIdx_FK03Nsk).ToString(), CStr(.Columns(nColIdx).Width))
             Next nColIdx
         End With
     End Sub
@@ -560,7 +560,7 @@ Partial Public Class SlipSearchForm
 
             ' cboJigyou starts at the login value only under LoginJigyou, otherwise at the blank
             ' index 0.
-            If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 FK04_GetComboSelectIndex(cboJigyou, gstrInpJigyou, True, 0, 0)
             Else
                 cboJigyou.SelectedIndex = 0 '空白

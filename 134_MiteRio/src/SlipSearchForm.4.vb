@@ -157,7 +157,7 @@ Partial Public Class SlipSearchForm
 
                 ' A limit of 0 means all rows are fetched. Any other value turns on the top-N
                 ' fetch.
-                If AppGlobals.gunyDEN_SEARCH_TOP = 0 Then          '上位Ｎ(10,50,100,全て)件取得
+                If FK01.gunyDEN_SEARCH_TOP = 0 Then          '上位Ｎ(10,50,100,全て)件取得
                     .topN = False
                 Else
                     .topN = True
@@ -216,10 +216,10 @@ Partial Public Class SlipSearchForm
                 End If
             End If
 
-            If AppGlobals.gunyDEN_SEARCH_TOP = 0 Then
+            If FK01.gunyDEN_SEARCH_TOP = 0 Then
                 lblSrsrchTop.Text = ""
             Else
-                lblSrsrchTop.Text = "上位" + AppGlobals.gunyDEN_SEARCH_TOP.ToString("#,##0") + "件まで表示"
+                lblSrsrchTop.Text = "上位" + FK01.gunyDEN_SEARCH_TOP.ToString("#,##0") + "件まで表示"
             End If
 
             ' The worker fills a new DataSet, so the previous result is disposed first.
@@ -379,19 +379,19 @@ Partial Public Class SlipSearchForm
 
             strDataNo = CStr(m_ds.Tables(0).Rows(Me.spd1_Main.ActiveRowIndex).Item("DATA_NO"))
 
-            Call IniFileHelper.Com05_PathBuild(AppGlobals.gstrExeDirNm, C_NSKDSP_EXENAME, strProcess_Name)
+            Call Com05.Com05_PathBuild(FK01.gstrExeDirNm, C_NSKDSP_EXENAME, strProcess_Name)
             ' Space-separated arguments: company code, input person, terminal, terminal name, 0,
             ' then the row's DATA_NO.
-            strAgmt = AppGlobals.gstrKaiCd & " " & AppGlobals.gstrInpMan & " " & AppGlobals.gstrTanmatu & " " & AppGlobals.gstrTanmatuName & " " & 0 & " " & strDataNo
+            strAgmt = FK01.gstrKaiCd & " " & FK01.gstrInpMan & " " & FK01.gstrTanmatu & " " & FK01.gstrTanmatuName & " " & 0 & " " & strDataNo
 
             If CheckHyojiPG(C_NSKDSP_PGID, "入出庫参照", "詳細表示", strErrmsg) <> 0 Then Exit Try
 
             hWnd = Me.Handle
-            If AppGlobals.FK01_FncToTopGamen(hWnd, strErrmsg) < 0 Then
+            If FK01.FK01_FncToTopGamen(hWnd, strErrmsg) < 0 Then
                 Exit Try
             End If
 
-            nRtn = AppGlobals.FK01_FncEntry_PGID(C_NSKDSP_PGID, strPG_ID, strPG_NM, strErrmsg, False)
+            nRtn = FK01.FK01_FncEntry_PGID(C_NSKDSP_PGID, strPG_ID, strPG_NM, strErrmsg, False)
             If nRtn <> 0 Then
                 ' A positive return means the program ID is already registered by another
                 ' terminal.
@@ -423,7 +423,7 @@ Partial Public Class SlipSearchForm
             ' Once bgwKick has started, bgwKick_RunWorkerCompleted re-enables the form instead.
             If kickComplete = False Then
                 hWnd = Me.Handle
-                AppGlobals.FK01_FncToTopGamen(hWnd, "")
+                FK01.FK01_FncToTopGamen(hWnd, "")
                 Me.Enabled = True
 
                 If strErrmsg <> "" Then
@@ -434,7 +434,7 @@ Partial Public Class SlipSearchForm
                 ' later launches are not blocked by it.
                 If prcComplete = True AndAlso chkComplete = False Then
                     '入出庫参照起動処理でエラー発生→プログラム管理テーブルクリアーしておく
-                    nRtn = AppGlobals.FK01_FncClear_PGID(C_NSKDSP_PGID, strErrmsg)
+                    nRtn = FK01.FK01_FncClear_PGID(C_NSKDSP_PGID, strErrmsg)
                     If nRtn <> 0 Then
                         MessageBox.Show(strErrmsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
@@ -449,15 +449,15 @@ Partial Public Class SlipSearchForm
     ''' </summary>
     Private Sub bgwKnsk_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwKnsk.DoWork
         Try
-            e.Result = CommonDefinitions.Com01Err.Err
+            e.Result = Com01Def.Com01Err.Err
             m_sBgErrMsg = ""
 
-            Select Case AppGlobals.gcnnMain.ExecuteAdapter(m_sSql, m_ds, "")
-                Case CommonDefinitions.Com01Err.Ok
-                    e.Result = CommonDefinitions.Com01Err.Ok
+            Select Case FK01.gcnnMain.ExecuteAdapter(m_sSql, m_ds, "")
+                Case Com01Def.Com01Err.Ok
+                    e.Result = Com01Def.Com01Err.Ok
 
-                Case CommonDefinitions.Com01Err.Inv
-                    e.Result = CommonDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
+                    e.Result = Com01Def.Com01Err.Inv
 
                 Case Else
                     m_sBgErrMsg = "データの読み込みに失敗しました。"
@@ -493,8 +493,8 @@ Partial Public Class SlipSearchForm
 
             ' Rows beyond the limit are read but not shown. For example, a limit of 100 with 250
             ' rows read shows 100 rows.
-            If AppGlobals.gunyDEN_SEARCH_TOP <> 0 AndAlso m_ds.Tables(0).Rows.Count > AppGlobals.gunyDEN_SEARCH_TOP Then
-                Me.spd1_Main.RowCount = AppGlobals.gunyDEN_SEARCH_TOP
+            If FK01.gunyDEN_SEARCH_TOP <> 0 AndAlso m_ds.Tables(0).Rows.Count > FK01.gunyDEN_SEARCH_TOP Then
+                Me.spd1_Main.RowCount = FK01.gunyDEN_SEARCH_TOP
             Else
                 Me.spd1_Main.RowCount = m_ds.Tables(0).Rows.Count
             End If
@@ -511,10 +511,10 @@ Partial Public Class SlipSearchForm
                     ' In-dates are left blank for issue rows and out-dates for receipt rows; rows
                     ' of any other type show both.
                     If CStr(.Item("DENKU_RM")) <> "出庫" Then
-                        Me.spd1_Main.Cells(nLoopCnt, 2).Value = DateAndSqlFormatter.Com06_DayFmt(CStr(.Item("IN_YMD")))
+                        Me.spd1_Main.Cells(nLoopCnt, 2).Value = Com06.Com06_DayFmt(CStr(.Item("IN_YMD")))
                     End If
                     If CStr(.Item("DENKU_RM")) <> "入庫" Then
-                        Me.spd1_Main.Cells(nLoopCnt, 3).Value = DateAndSqlFormatter.Com06_DayFmt(CStr(.Item("OUT_YMD")))
+                        Me.spd1_Main.Cells(nLoopCnt, 3).Value = Com06.Com06_DayFmt(CStr(.Item("OUT_YMD")))
                     End If
                     Me.spd1_Main.Cells(nLoopCnt, 4).Value = CStr(.Item("DENKU_RM"))
                     Me.spd1_Main.Cells(nLoopCnt, 5).Value = CStr(.Item("NYUSOUKO_RM"))
@@ -676,7 +676,7 @@ Partial Public Class SlipSearchForm
 
             '対象画面が表示中の場合は閉じてもらうまで待つ
             Do
-                Dim nRtn As Integer = AppGlobals.FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
+                Dim nRtn As Integer = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
                 If nRtn = 0 Then
                     RtCode = 0
                     Exit Try
@@ -684,7 +684,7 @@ Partial Public Class SlipSearchForm
                 If nRtn <> 15 Then
                     Exit Try
                 End If
-                If AppGlobals.FK01_FncToTopGamen(hWnd, PO_ErrMsg) < 0 Then
+                If FK01.FK01_FncToTopGamen(hWnd, PO_ErrMsg) < 0 Then
                     Exit Try
                 End If
             Loop While MessageBox.Show(PI_TargetPgNm + "画面は表示中です。" + PI_TargetPgNm + "画面を閉じてからOKボタンをクリックしてください。" + vbCrLf + _

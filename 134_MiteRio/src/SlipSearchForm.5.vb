@@ -25,7 +25,7 @@ Partial Public Class SlipSearchForm
         ' exception paths all return an error.
         ReadPgHandle = -255
 
-        Dim e As CommonDefinitions.Com01Err
+        Dim e As Com01Def.Com01Err
         Dim LSQL As String
         Dim LDs As DataSet = Nothing
 
@@ -47,16 +47,16 @@ Partial Public Class SlipSearchForm
             LSQL = LSQL & " HWND <> 0 AND "
             ' Single quotes are doubled so each value stays inside its SQL string literal.
             LSQL = LSQL & " PG_ID = '" & Replace(PI_PgId, "'", "''") & "' AND "
-            LSQL = LSQL & " TANID = '" & Replace(ProductSettings.gstrTanmatu, "'", "''") & "' AND "
-            LSQL = LSQL & " KAISYA_CD = '" & Replace(ProductSettings.gstrKaiCd, "'", "''") & "' "
+            LSQL = LSQL & " TANID = '" & Replace(FK01.gstrTanmatu, "'", "''") & "' AND "
+            LSQL = LSQL & " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             LDs = New DataSet
-            e = ProductSettings.gcnnMain.ExecuteAdapter(LSQL, LDs, "")
+            e = FK01.gcnnMain.ExecuteAdapter(LSQL, LDs, "")
 
             If CInt(e) <> 0 Then
                 ' Inv is reported as warning 15 with an empty message; any other nonzero result is
                 ' an error.
-                If e = CommonDefinitions.Com01Err.Inv Then
+                If e = Com01Def.Com01Err.Inv Then
                     ReadPgHandle = 15
                     Exit Try
                 Else

@@ -161,7 +161,7 @@ Public Module WarehouseSlipLookup
         Dim SYUSOUKO_CD As String
         Dim InWarehouseRemark As String
         Dim SYUSOUKO_RM As String
-        Dim LOG_FL As AppDefinitions.genmLogKbn
+        Dim LOG_FL As FKDef.genmLogKbn
         Dim DENKU_RM As String  'データ名から
         Dim TAN_RM As String    'データ名から
 
@@ -288,7 +288,7 @@ Public Module WarehouseSlipLookup
 
         Dim Ds As DataSet = Nothing
         Dim strSql As String
-        Dim Com01_Err As CommonDefinitions.Com01Err
+        Dim Com01_Err As Com01Def.Com01Err
 
         Dim DetailInfo As New WarehouseSlipRow
 
@@ -318,10 +318,10 @@ Public Module WarehouseSlipLookup
             End If
 
             Ds = New DataSet
-            Com01_Err = ProductSettings.gcnnMain.ExecuteAdapter(strSql, Ds, "")
+            Com01_Err = FK01.gcnnMain.ExecuteAdapter(strSql, Ds, "")
 
-            If Com01_Err <> CommonDefinitions.Com01Err.OK Then
-                If Com01_Err = CommonDefinitions.Com01Err.Inv Then
+            If Com01_Err <> Com01Def.Com01Err.OK Then
+                If Com01_Err = Com01Def.Com01Err.Inv Then
                     RV = 15 '対象データなし
                     Exit Try
                 Else
@@ -420,7 +420,7 @@ Public Module WarehouseSlipLookup
 
                 'SQLを作成する
                 If m_JokenFk03Nsk.topN Then
-                    sb.AppendLine("SELECT DISTINCT TOP " & ProductSettings.gunyDEN_SEARCH_TOP & "  ")
+                    sb.AppendLine("SELECT DISTINCT TOP " & FK01.gunyDEN_SEARCH_TOP & "  ")
                 Else
                     sb.AppendLine("SELECT DISTINCT  ")
                 End If
@@ -467,34 +467,34 @@ Public Module WarehouseSlipLookup
                     If ii <> 0 Then
                         sb.AppendLine(" NSB.MNT_YMD = NSH.MNT_YMD AND ")
                     End If
-                    sb.AppendLine("   NSB.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "'")
+                    sb.AppendLine("   NSB.KAISYA_CD = '" & FK01.gstrKaiCd & "'")
                 End If
 
                 ' Every joined table is restricted to the same company code,
                 ' ProductSettings.gstrKaiCd.
                 sb.AppendLine(" LEFT JOIN C06_DENKU AS DK ON ")
                 sb.AppendLine("   DK.DENKU_CD = NSH.DENKU_CD AND ")
-                sb.AppendLine("   DK.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "' ")
+                sb.AppendLine("   DK.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 sb.AppendLine(" LEFT JOIN M50_SOUKO AS SK1 ON ")
                 sb.AppendLine("   SK1.SOUKO_CD = NSH.NYUSOUKO_CD AND ")
-                sb.AppendLine("   SK1.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "' ")
+                sb.AppendLine("   SK1.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 sb.AppendLine(" LEFT JOIN M50_SOUKO AS SK2 ON ")
                 sb.AppendLine("   SK2.SOUKO_CD = NSH.SYUSOUKO_CD AND ")
-                sb.AppendLine("   SK2.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "' ")
+                sb.AppendLine("   SK2.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 sb.AppendLine(" LEFT JOIN M29_TANTO AS TN1 ON ")
                 sb.AppendLine("   TN1.TAN_CD = NSH.TAN_CD AND ")
-                sb.AppendLine("   TN1.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "' ")
+                sb.AppendLine("   TN1.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 sb.AppendLine(" LEFT JOIN M20_JIGYOUSYO AS JG ON ")
                 sb.AppendLine("   JG.JIGYOU_CD = NSH.JIGYOU_CD AND ")
-                sb.AppendLine("   JG.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "' ")
+                sb.AppendLine("   JG.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 sb.AppendLine(" LEFT JOIN M29_TANTO AS TN2 ON ")
                 sb.AppendLine("   TN2.TAN_CD = NSH.INPMAN AND ")
-                sb.AppendLine("   TN2.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "' ")
+                sb.AppendLine("   TN2.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 ' Every condition below ends with " AND ", and only the KAISYA_CD condition has
                 ' none, so it must stay last.
@@ -528,7 +528,7 @@ Public Module WarehouseSlipLookup
                 If m_JokenFk03Nsk.LastChgYmd_from.Trim <> "" Then
                     ' Compared against midnight at the start of the given day, so rows changed at
                     ' any time on that day are included.
-                    sb.AppendLine(" NSH.CHG_YMD >= '" & DateAndSqlFormatter.Com06_DayFmt(m_JokenFk03Nsk.LastChgYmd_from.Trim) & " 00:00:00' AND ")
+                    sb.AppendLine(" NSH.CHG_YMD >= '" & Com06.Com06_DayFmt(m_JokenFk03Nsk.LastChgYmd_from.Trim) & " 00:00:00' AND ")
                 End If
 
                 If m_JokenFk03Nsk.DEN_NO_from.Trim <> "" Then
@@ -567,8 +567,8 @@ Public Module WarehouseSlipLookup
                 ' The whole text is matched as one phrase in TEKI_NM1 or TEKI_NM2, not split into
                 ' words like the item name. LOWER on both sides makes the match case-insensitive.
                 If m_JokenFk03Nsk.TEKI_NM_like.Trim <> "" Then
-                    sb.AppendLine(" (LOWER(NSH.TEKI_NM1) LIKE LOWER( N'%" & DateAndSqlFormatter.Com06_ForSql(Trim(m_JokenFk03Nsk.TEKI_NM_like), False) & "%') " &
-                                                " OR LOWER(NSH.TEKI_NM2) LIKE LOWER( N'%" & DateAndSqlFormatter.Com06_ForSql(Trim(m_JokenFk03Nsk.TEKI_NM_like), False) & "%')) AND ")
+                    sb.AppendLine(" (LOWER(NSH.TEKI_NM1) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(m_JokenFk03Nsk.TEKI_NM_like), False) & "%') " &
+                                                " OR LOWER(NSH.TEKI_NM2) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(m_JokenFk03Nsk.TEKI_NM_like), False) & "%')) AND ")
                 End If
 
                 If m_JokenFk03Nsk.ItemCode.Trim <> "" Then
@@ -583,8 +583,8 @@ Public Module WarehouseSlipLookup
                     For Each wkHin In wkAryHin
                         If Trim(wkHin) <> "" Then
                             sb.AppendLine(" ((LOWER(NSB.HIN_NM1) LIKE LOWER( N'%" &
-                                DateAndSqlFormatter.Com06_ForSql(Trim(wkHin), False) & "%') COLLATE Japanese_CI_AI ) " &
-                                " OR (LOWER(NSB.KIKAKU) LIKE LOWER( N'%" & DateAndSqlFormatter.Com06_ForSql(Trim(wkHin), False) & "%') COLLATE Japanese_CI_AI )) AND ")
+                                Com06.Com06_ForSql(Trim(wkHin), False) & "%') COLLATE Japanese_CI_AI ) " &
+                                " OR (LOWER(NSB.KIKAKU) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(wkHin), False) & "%') COLLATE Japanese_CI_AI )) AND ")
                         End If
                     Next
                 End If
@@ -599,8 +599,8 @@ Public Module WarehouseSlipLookup
                 End If
 
                 If m_JokenFk03Nsk.BIKOU_like.Trim <> "" Then
-                    sb.AppendLine(" (LOWER(NSB.BIKOU) LIKE LOWER( N'%" & DateAndSqlFormatter.Com06_ForSql(Trim(m_JokenFk03Nsk.BIKOU_like), False) & "%') " &
-                                                "OR LOWER(NSB.BIKOU2) LIKE LOWER( N'%" & DateAndSqlFormatter.Com06_ForSql(Trim(m_JokenFk03Nsk.BIKOU_like), False) & "%')) AND ")
+                    sb.AppendLine(" (LOWER(NSB.BIKOU) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(m_JokenFk03Nsk.BIKOU_like), False) & "%') " &
+                                                "OR LOWER(NSB.BIKOU2) LIKE LOWER( N'%" & Com06.Com06_ForSql(Trim(m_JokenFk03Nsk.BIKOU_like), False) & "%')) AND ")
                 End If
 
                 ' With both flags False neither Case matches, so no CHECK_MK filter is added, the
@@ -619,7 +619,7 @@ Public Module WarehouseSlipLookup
                 End If
 
 
-                sb.AppendLine(" NSH.KAISYA_CD = '" & ProductSettings.gstrKaiCd & "' ")
+                sb.AppendLine(" NSH.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
                 ' ORDER BY is added inside a half only when that half is a TOP query inside the
                 ' UNION, so its TOP keeps the first N by the chosen sort key. Without
@@ -667,7 +667,7 @@ Public Module WarehouseSlipLookup
             If m_JokenFk03Nsk.LogData_Include Then
                 sb.Length = 0
                 If m_JokenFk03Nsk.topN Then
-                    sb.AppendLine("SELECT TOP " & ProductSettings.gunyDEN_SEARCH_TOP & " ")
+                    sb.AppendLine("SELECT TOP " & FK01.gunyDEN_SEARCH_TOP & " ")
                 Else
                     sb.AppendLine("SELECT ")
                 End If

@@ -84,13 +84,13 @@ Partial Public Class FRM_LZ11_001
 #End Region
 
     Private Const C_URIDAI_PGID As String = "LZ12"
-    Private Const C_URIDAI_EXENAME As String = "SeldaFen_LZ12.exe"
+    Private Const C_URIDAI_EXENAME As String = "FkHb_LZ12.exe"
 
 #Region "Excel帳票出力用に追加"
     ''' <summary>
     ''' Begins with a backslash, so the folder it is appended to must not end in one.
     ''' </summary>
-    Private Const C_XLS_FMT_FILENM As String = "\SeldaFen_ListFmtLZ11_商品在庫一覧表.xlsx"
+    Private Const C_XLS_FMT_FILENM As String = "\FkHb_ListFmtLZ11_商品在庫一覧表.xlsx"
     Private Const C_XLS_SHEET_NM_HIN As String = "商品別"
     Private Const C_XLS_SHEET_NM_LOT As String = "ロット別"
 

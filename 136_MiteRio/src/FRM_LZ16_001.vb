@@ -100,28 +100,28 @@ Partial Public Class FRM_LZ16_001
             pnl1.Dock = DockStyle.Fill
 
             'フォーム＝手動設定、大きさ・位置＝復活
-            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", WORK) = 0 And WORK <> "" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", WORK) = 0 And WORK <> "" Then
                 ' WindowState is saved as its integer value, and CStr of the enum gives the same
                 ' numeric string. A minimized state restores neither state nor size and position.
                 If WORK = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf WORK <> CStr(FormWindowState.Minimized) Then
-                    If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", WORK) = 0 And WORK <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", WORK) = 0 And WORK <> "" Then
                         Me.Width = CInt(WORK)
                     End If
-                    If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", WORK) = 0 And WORK <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", WORK) = 0 And WORK <> "" Then
                         Me.Height = CInt(WORK)
                     End If
-                    If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", WORK) = 0 And WORK <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", WORK) = 0 And WORK <> "" Then
                         Me.Top = CInt(WORK)
                     End If
-                    If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", WORK) = 0 And WORK <> "" Then
+                    If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", WORK) = 0 And WORK <> "" Then
                         Me.Left = CInt(WORK)
                     End If
                 End If
             End If
             ' Preview is on unless the INI holds exactly "0", so a missing key means preview.
-            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", WORK) = 0 And WORK = "0" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Preview", WORK) = 0 And WORK = "0" Then
                 chkPreview.Checked = False
             Else
                 chkPreview.Checked = True
@@ -188,11 +188,11 @@ Partial Public Class FRM_LZ16_001
         Dim strMSG As String = ""
         Try
             'アクティブ画面の更新
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strMSG) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMSG) < 0 Then
                 Exit Try
             End If
             'ショートカットキーの設定
-            ControlDefaults.SetShortcuts(Me, GcShortcut1)
+            CtlDef.SetShortcuts(Me, GcShortcut1)
 
             'コントロールを初期条件で表示(起動後、初回のみ)
             SubChangeMode(MyMode.Init)
@@ -218,15 +218,15 @@ Partial Public Class FRM_LZ16_001
     Private Sub FRM_LZ16_001_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         FK01_WriteOpeLog("終了")
 
-        IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
-        IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
-        IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
-        IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
-        IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
         If chkPreview.Checked = True Then
-            IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "1")
         Else
-            IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "0")
+            Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Preview", "0")
         End If
 
         WriteIni()
@@ -242,7 +242,7 @@ Partial Public Class FRM_LZ16_001
     Private Sub FRM_LZ16_001_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         ' F1 is ignored while a drop-down is open, or while a search or print has the form
         ' disabled, which prevents a second run starting.
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then Exit Sub
         If Me.Enabled = False Then Exit Sub
         Select Case e.KeyCode
             Case Keys.F1
@@ -379,7 +379,7 @@ Partial Public Class FRM_LZ16_001
             spdMain.Visible = True
 
             'フォアグランドウィンドウ化と処理中画面消去
-            Call AppGlobals.FK01_FncToTopGamen(Me.Handle, strMSG)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, strMSG)
             m_frmSyori.Close()
             m_frmSyori = Nothing
 
@@ -402,7 +402,7 @@ Partial Public Class FRM_LZ16_001
                 ' the form is re-enabled.
                 If m_frmSyori IsNot Nothing Then
                     'フォアグランドウィンドウ化と処理中画面消去
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle)
+                    Call FK01.FK01_FncToTopGamen(Me.Handle)
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -963,12 +963,12 @@ Partial Public Class FRM_LZ16_001
             Dim wk As String = ""
             Dim WinPrinter As Boolean = False
             Dim DefaultPrinter As String = ""
-            Call IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", wk)
+            Call Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", wk)
             Dim NowPrinter As String = ""
 
             ' Prefers the printer from the previous run and falls back to the default. With
             ' preview on, printing goes ahead even when no printer is found.
-            NowPrinter = PrinterUtility.Com02_CheckWanPrinter(wk, DefaultPrinter, WinPrinter)
+            NowPrinter = Com02.Com02_CheckWanPrinter(wk, DefaultPrinter, WinPrinter)
             If NowPrinter = "" Then
                 NowPrinter = DefaultPrinter
                 If chkPreview.Checked = False And NowPrinter = "" Then
@@ -979,7 +979,7 @@ Partial Public Class FRM_LZ16_001
             End If
             ' VB-Report prints to the default printer, so the chosen printer is made default
             ' first.
-            AppGlobals.FK01_SetDefaultPrinter(NowPrinter)
+            FK01.FK01_SetDefaultPrinter(NowPrinter)
 
             ' PrintCommon fills strMSG itself, and Finally shows it.
             If PrintCommon(False, strMSG) < 0 Then
@@ -1013,7 +1013,7 @@ Partial Public Class FRM_LZ16_001
             Try
                 If m_frmSyori IsNot Nothing Then
                     'フォアグランドウィンドウ化と処理中画面消去
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle)
+                    Call FK01.FK01_FncToTopGamen(Me.Handle)
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -1076,7 +1076,7 @@ Partial Public Class FRM_LZ16_001
             Try
                 If m_frmSyori IsNot Nothing Then
                     'フォアグランドウィンドウ化と処理中画面消去
-                    Call AppGlobals.FK01_FncToTopGamen(Me.Handle)
+                    Call FK01.FK01_FncToTopGamen(Me.Handle)
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
@@ -1095,7 +1095,7 @@ Partial Public Class FRM_LZ16_001
             PO_ErrMsg = ""
 
             'デザインファイルがあるか？
-            If IniFileAccess.Com05_CheckFileExist(gstrXlsDirNm & "\" & C_XLS_FMT_FILENM, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(gstrXlsDirNm & "\" & C_XLS_FMT_FILENM, False) <> 0 Then
                 PO_ErrMsg = "デザインファイルがありません" & vbCrLf & "(" & gstrXlsDirNm & "\" & C_XLS_FMT_FILENM & ")"
                 Exit Try
             End If
@@ -1134,7 +1134,7 @@ Partial Public Class FRM_LZ16_001
             If PrintData(PI_ForExcel) < 0 Then Exit Try
 
             'フォアグランドウィンドウ化と処理中画面消去
-            Call AppGlobals.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
+            Call FK01.FK01_FncToTopGamen(Me.Handle, PO_ErrMsg)
             ' On failure the progress form stays open for the caller's Finally to close.
             m_frmSyori.Close()
             m_frmSyori = Nothing
@@ -1435,7 +1435,7 @@ Partial Public Class FRM_LZ16_001
     End Function
 
     Private Sub XlsxReport1_Error(sender As Object, e As AdvanceSoftware.VBReport.ReportErrorEventArgs) Handles XlsxReport1.Error
-        Call PrinterUtility.Com02_JudgeVBReportError(XlsxReport1, e)
+        Call Com02.Com02_JudgeVBReportError(XlsxReport1, e)
     End Sub
 
 
@@ -1463,20 +1463,20 @@ Partial Public Class FRM_LZ16_001
         Dim ret As Integer = -255
         Try
             ' Only "1" turns the shortage filter on. A missing key leaves it off.
-            If IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Jogai_KafusokuZero", WORK) = 0 And WORK = "1" Then
+            If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Jogai_KafusokuZero", WORK) = 0 And WORK = "1" Then
                 MDL_LZ16_Main.m_Joken.Jogai_KafusokuZero = True
             Else
                 MDL_LZ16_Main.m_Joken.Jogai_KafusokuZero = False
             End If
 
             WORK = ""
-            Call IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoCd1", WORK)
+            Call Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoCd1", WORK)
             txtSoukoCd1.Text = WORK
             WORK = ""
-            Call IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoCd2", WORK)
+            Call Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoCd2", WORK)
             txtSoukoCd2.Text = WORK
             WORK = ""
-            Call IniFileAccess.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoCd3", WORK)
+            Call Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SoukoCd3", WORK)
             txtSoukoCd3.Text = WORK
 
             WORK = ""
@@ -1503,15 +1503,15 @@ Partial Public Class FRM_LZ16_001
         Try
 
             If MDL_LZ16_Main.m_Joken.Jogai_KafusokuZero Then
-                Call IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_KafusokuZero", "1")
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_KafusokuZero", "1")
             Else
-                Call IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_KafusokuZero", "0")
+                Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Jogai_KafusokuZero", "0")
             End If
 
             ' The codes are saved as typed and trimmed only when read into m_Joken.
-            Call IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoCd1", txtSoukoCd1.Text)
-            Call IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoCd2", txtSoukoCd2.Text)
-            Call IniFileAccess.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoCd3", txtSoukoCd3.Text)
+            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoCd1", txtSoukoCd1.Text)
+            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoCd2", txtSoukoCd2.Text)
+            Call Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "SoukoCd3", txtSoukoCd3.Text)
 
             ret = 0
             Exit Try

@@ -18,7 +18,7 @@ Public Class StockDetailSettingsForm
         Dim strMsg As String = ""
         Dim strPrinter As String = ""
         Try
-            ControlDefaults.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             CategoryName1.Text = gstrHIN_KBN1
             CategoryName2.Text = gstrHIN_KBN2
@@ -89,7 +89,7 @@ Public Class StockDetailSettingsForm
     ''' <param name="e"></param>
     Private Sub FRM_LZ16_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         'プルダウンが表示されていない時
-        If ControlDefaults.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled = True Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) = False AndAlso Me.Enabled = True Then
             Select Case e.KeyCode
                 Case Keys.Enter
                     Dim c = Me.ActiveControl.Name

@@ -178,7 +178,7 @@ Partial Public Class CompletedGoodsLotForm
             End If
 
             'ファンクションログ出力
-            AppSettings.FK01_WriteOpeLog("条件上書", cboJoken.SelectedItem.Text)
+            FK01.FK01_WriteOpeLog("条件上書", cboJoken.SelectedItem.Text)
 
             '条件をテーブルに保存
             UpdateJokenDB(cboJoken.SelectedItem.Text, m_Joken, strErrMsg)
@@ -273,7 +273,7 @@ Partial Public Class CompletedGoodsLotForm
             End If
 
             'ファンクションログ出力
-            AppSettings.FK01_WriteOpeLog("条件保存", strInputJokenNm)
+            FK01.FK01_WriteOpeLog("条件保存", strInputJokenNm)
 
             '条件をテーブルに保存
             strRtn = UpdateJokenDB(strInputJokenNm, m_Joken, strErrMsg)
@@ -306,7 +306,7 @@ Partial Public Class CompletedGoodsLotForm
             Me.Cursor = Cursors.WaitCursor
 
             'ファンクションログ
-            AppSettings.FK01_WriteOpeLog("条件削除", cboJoken.SelectedItem.Text)
+            FK01.FK01_WriteOpeLog("条件削除", cboJoken.SelectedItem.Text)
 
             '条件をDBから削除
             If FK12_Joken.DeleteJokenFromDB(Me.cboJoken.SelectedItem.Text, strErrMsg) < 0 Then
@@ -342,7 +342,7 @@ Partial Public Class CompletedGoodsLotForm
         Try
             ' A non-zero return from BeginTrans means no transaction was started. bolTrans stays
             ' False, so no rollback is tried.
-            If AppSettings.gcnnMain.BeginTrans() <> 0 Then
+            If FK01.gcnnMain.BeginTrans() <> 0 Then
                 strErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -354,7 +354,7 @@ Partial Public Class CompletedGoodsLotForm
             If SaveUserJoken(m_Joken.JokenNm, PI_Joken, strErrMsg) < 0 Then
                 Exit Try
             End If
-            AppSettings.gcnnMain.Commit()
+            FK01.gcnnMain.Commit()
             bolTrans = False
             strRtn = 0
 
@@ -366,7 +366,7 @@ Partial Public Class CompletedGoodsLotForm
             ' Rolls back only when the commit was not reached and a transaction is open. This
             ' covers both a SaveUserJoken failure and an exception.
             If Not strRtn = 0 And bolTrans = True Then
-                AppSettings.gcnnMain.RollBack()
+                FK01.gcnnMain.RollBack()
                 bolTrans = False
             End If
             Me.Enabled = True

@@ -10,7 +10,7 @@ Partial Public Class CompletedGoodsLotForm
 
         Try
             'INI初期化
-            Com05_IniSet(AppSettings.gstrMyPgIniFullPath, "生産明細表" & "_" & m_Joken.JokenNm & "_幅", Nothing, "")
+            Com05_IniSet(FK01.gstrMyPgIniFullPath, "生産明細表" & "_" & m_Joken.JokenNm & "_幅", Nothing, "")
 
         Catch ex As Exception
             Dim st As New StackTrace()

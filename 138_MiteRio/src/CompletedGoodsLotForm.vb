@@ -40,10 +40,10 @@ Partial Public Class CompletedGoodsLotForm
             '品名ラベル初期設定
             txtKanseiHinCd.m_KouseiCheckOn = 2
             txtKanseiHinCd.m_KouseiLockOn = 7
-            lblKanseiHinNm2Title.Text = AppSettings.gstrKIKAKU_TITLE
+            lblKanseiHinNm2Title.Text = FK01.gstrKIKAKU_TITLE
             txtHinCd.m_KouseiCheckOn = 1
             txtHinCd.m_KouseiLockOn = 7
-            lblHinNm2Title.Text = AppSettings.gstrKIKAKU_TITLE
+            lblHinNm2Title.Text = FK01.gstrKIKAKU_TITLE
 
             'コンボの作成
             FK04.FK04_SetCombo_Jigyou(True, strMSG, cboJigyou)
@@ -71,11 +71,11 @@ Partial Public Class CompletedGoodsLotForm
             txtKikaku.MaxLength = 40
             txtBikou.MaxLength = 20
 
-            lblHinKbnNm1.Text = AppSettings.gstrHIN_KBN1
-            lblHinKbnNm2.Text = AppSettings.gstrHIN_KBN2
-            lblHinKbnNm3.Text = AppSettings.gstrHIN_KBN3
-            lblHinKbnNm4.Text = AppSettings.gstrHIN_KBN4
-            lblHinKbnNm5.Text = AppSettings.gstrHIN_KBN5
+            lblHinKbnNm1.Text = FK01.gstrHIN_KBN1
+            lblHinKbnNm2.Text = FK01.gstrHIN_KBN2
+            lblHinKbnNm3.Text = FK01.gstrHIN_KBN3
+            lblHinKbnNm4.Text = FK01.gstrHIN_KBN4
+            lblHinKbnNm5.Text = FK01.gstrHIN_KBN5
 
             '並び順コンボボックス設定
             SetSortCombo(cboKey1, cboKey2, cboKey3)
@@ -88,34 +88,34 @@ Partial Public Class CompletedGoodsLotForm
                 ' or To means no bound on that side.
                 .orgMaxValue = 9999999
                 .orgMinValue = -9999999
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             '完成数量TO
             With txtKanseiSurTo
                 .orgMaxValue = 9999999
                 .orgMinValue = -9999999
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             '受注単価FROM
             With txtUkeTankaFr
                 ' Unit prices allow 9 integer digits, so ±999,999,999.
                 .orgMaxValue = 999999999
                 .orgMinValue = -999999999
-                .SetDisplayFields(AppSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(9, AppSettings.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
             '受注単価TO
             With txtUkeTankaTo
                 .orgMaxValue = 999999999
                 .orgMinValue = -999999999
-                .SetDisplayFields(AppSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(9, AppSettings.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
             '受注金額FROM
             With txtUkeKinFr
@@ -141,49 +141,49 @@ Partial Public Class CompletedGoodsLotForm
             With txtKouseiSurFr
                 .orgMaxValue = 9999999
                 .orgMinValue = -9999999
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             '構成数量TO
             With txtKouseiSurTo
                 .orgMaxValue = 9999999
                 .orgMinValue = -9999999
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             '数量FROM
             With txtSurFr
                 .orgMaxValue = 9999999
                 .orgMinValue = -9999999
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             '数量TO
             With txtSurTo
                 .orgMaxValue = 9999999
                 .orgMinValue = -9999999
-                .SetDisplayFields(AppSettings.gKetaSUR_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaSUR_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(7, AppSettings.gKetaSUR_SYOSU_DISP, "")
+                .SetInputFields(7, FK01.gKetaSUR_SYOSU_DISP, "")
             End With
             '仕掛単価FROM
             With txtTankaFr
                 .orgMaxValue = 999999999
                 .orgMinValue = -999999999
-                .SetDisplayFields(AppSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(9, AppSettings.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
             '仕掛単価TO
             With txtTankaTo
                 .orgMaxValue = 999999999
                 .orgMinValue = -999999999
-                .SetDisplayFields(AppSettings.gKetaTANKA_SYOSU_DISP, ",")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
                 .AllowDeleteToNull = True
-                .SetInputFields(9, AppSettings.gKetaTANKA_SYOSU_DISP, "")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
             '仕掛金額FROM
             With txtKinFr
@@ -208,7 +208,7 @@ Partial Public Class CompletedGoodsLotForm
             ' The INI section is the form name with "002" replaced by "001", so FRM_LZ62_002 reads
             ' FRM_LZ62_001. The save in btnOk_Click builds the same key, and both must stay in
             ' step. A stored name counts only if the call returns 0 and the name is non-empty.
-            If IniFileUtil.Com05_IniGet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strPrinterNm) = 0 And strPrinterNm <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", strPrinterNm) = 0 And strPrinterNm <> "" Then
                 strIniPrinterTmp = Trim(strPrinterNm)
             End If
 
@@ -366,7 +366,7 @@ Partial Public Class CompletedGoodsLotForm
             ' Same section and key as the read in the constructor. Because this runs only after
             ' both checks pass, a cancelled or rejected dialog never changes the remembered
             ' printer.
-            IniFileUtil.Com05_IniSet(AppSettings.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             ' DialogResult is set before Close so the caller reads OK. Cancel and Escape only call

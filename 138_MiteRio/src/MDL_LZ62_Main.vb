@@ -74,7 +74,7 @@ Module MDL_LZ62_Main
 
         End Sub
 
-        Public Sub CopyItem(ByRef PI_Unyo As AppSettings.gtypUnyoInfo)
+        Public Sub CopyItem(ByRef PI_Unyo As FK01.gtypUnyoInfo)
 
             Me.TAN_CD = PI_Unyo.TAN_CD
             Me.PGID = PI_Unyo.PGID
@@ -92,7 +92,7 @@ Module MDL_LZ62_Main
     End Structure
 
     ' Excel VBA マクロ支援を利用する場合 gSubConvert_FromVBReport を実行する
-    Public Const C_XLS_CONVERT_FILENM As String = "\SeldaFen_HenkanMacro.xlsm"
+    Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"
     Public Const C_XLS_CONVERT_MACRONM As String = "gSubConvert_FromVBReport"
 
     ' VBReport_XLST セル追加行, ページ行数
@@ -103,7 +103,7 @@ Module MDL_LZ62_Main
 
     Private m_mutex As System.Threading.Mutex
 
-    Public m_frmSyori As ProgressDialog = Nothing
+    Public m_frmSyori As FRM_COM09_001 = Nothing
     Public m_Joken As ProductionDetailReport.Joken     '条件
     Public m_DefaultJokenCount As Integer
     Public m_ExcelTemplateNm As String
@@ -142,16 +142,16 @@ Module MDL_LZ62_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             '   グローバル変数に各個別処理ＩＤを設定する(データベース接続が必要なＩＤのみ)
-            AppSettings.gstrPgID = C_PG_ID
+            FK01.gstrPgID = C_PG_ID
 
             '   メイン処理開始
-            If AppSettings.FK01_Initialize(True, strErrMsg) <> 0 Then
+            If FK01.FK01_Initialize(True, strErrMsg) <> 0 Then
                 '   終了
                 Exit Sub
 
             Else
                 ' 起動ログ出力
-                AppSettings.FK01_WriteOpeLog("起動", "")
+                FK01.FK01_WriteOpeLog("起動", "")
             End If
 
             '   初期画面の表示
@@ -166,7 +166,7 @@ Module MDL_LZ62_Main
             End Using
 
             ' 違う画面になった場合を考え、ここでコネクションクローズ
-            AppSettings.FK01_Finalize()
+            FK01.FK01_Finalize()
             ' FK01_Finalize is reached only on the normal path. An exception skips it.
             Exit Sub
 

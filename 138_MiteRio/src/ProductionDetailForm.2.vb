@@ -9,7 +9,7 @@ Imports AdvanceSoftware.VBReport
 Imports MiteRio.XlsxUtil
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '固定項目：定数定義
 
@@ -92,8 +92,8 @@ Partial Public Class ProductionDetailForm
             Else
                 Me.chkPreview.Checked = True
             End If
-            ' For example, ID "A1" and name "List" give "SeldaFen_ListFmtA1_List.xlsx".
-            m_ExcelTemplateNm = "SeldaFen_ListFmt" + gstrPgID + "_" + gstrPgNm + ".xlsx"
+            ' For example, ID "A1" and name "List" give "FkHb_ListFmtA1_List.xlsx".
+            m_ExcelTemplateNm = "FkHb_ListFmt" + gstrPgID + "_" + gstrPgNm + ".xlsx"
             ' Z-order decides docking: the control furthest back docks first. Sending pnl1
             ' back first, then pnlFoot, then pnlTitle leaves the title and footer docked
             ' before the Fill panel, so pnl1 takes only the remaining space. Changing this

@@ -1,5 +1,5 @@
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Returns 0 on success and -255 if any style or setting step fails. Errors are shown here.
@@ -147,11 +147,11 @@ Partial Public Class ProductionDetailForm
                 Exit Try
             End If
 
-            AppSettings.FK01_WriteOpeLog("集計", cboJoken.Text + ", 伝票日付:  " + txtDenYmdFr.Text + " ～ " + txtDenYmdTo.Text)
+            FK01.FK01_WriteOpeLog("集計", cboJoken.Text + ", 伝票日付:  " + txtDenYmdFr.Text + " ～ " + txtDenYmdTo.Text)
 
             ' Two stages: one step for the fetch (SetBarValue(1, ...) then CountUp(0)), then one
             ' step per row while the sheet fills.
-            m_frmSyori = New ProgressDialog(Me, True, New String() {"データ取得中", "データ表示中"})
+            m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
             spdMain.Visible = False

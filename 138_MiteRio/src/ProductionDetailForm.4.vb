@@ -1,5 +1,5 @@
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region " Local Const "
     'スタイル定数

@@ -3,7 +3,7 @@ Imports AppSettings
 
 Partial Public Class ProductionDetailForm
 
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 
 #Region "即時修正"
@@ -234,7 +234,7 @@ Partial Public Class ProductionDetailForm
             Call SubSetExportCol_Pivt()
 
             frmSubSyokiti = New FRM_FK12_001("LZ62", "生産明細表")
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F9, BaseForm.SyoriBtnState.InUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.InUse)
             ' On cancel, Exit Sub still runs Finally, which resets the F9 button and closes the
             ' dialog.
             If frmSubSyokiti.ShowDialog(Me) <> DialogResult.OK Then
@@ -243,10 +243,10 @@ Partial Public Class ProductionDetailForm
 
             frmSubSyokiti.Dispose()
             frmSubSyokiti = Nothing
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F9, BaseForm.SyoriBtnState.CanUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.CanUse)
 
             '処理状況表示
-            m_frmSyori = New ProgressDialog(Me, True, "データ取得中", "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ出力中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             'EXCEL出力 m_frmSyori で新帳票対応
@@ -287,7 +287,7 @@ Partial Public Class ProductionDetailForm
             ErrMsg = ex.Message & vbCrLf & vbCrLf & _
                   st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
         Finally
-            SyoriBtnChg(BaseForm.SyoriBtnIdxCom.F9, BaseForm.SyoriBtnState.CanUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.CanUse)
             ' Each cleanup step has its own Try, so one failure does not skip the rest.
             Try
                 If Not ds Is Nothing Then
@@ -500,7 +500,7 @@ Partial Public Class ProductionDetailForm
             End If
 
             '処理状況表示
-            m_frmSyori = New ProgressDialog(Me, True, "データ出力中")
+            m_frmSyori = New FRM_COM09_001(Me, True, "データ出力中")
             m_frmSyori.SetBarValue(1, 0, 0)
 
             ' SyukeiGokei selects the totals-only layout instead of the detail list.

@@ -1,5 +1,5 @@
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'グループ明細の場合、集計するため
 
@@ -141,7 +141,7 @@ Partial Public Class ProductionDetailForm
 
                             Select Case .format
                                 Case ProductionDetailReport.enmOutFormat.day
-                                    XlsxReport1.Cell("**項目", cellX, cellY).Value = DateFormatUtil.Com06_DayFmt(DateFormatUtil.Com06_99toDD(CStr(PI_row(.fieldNm))))
+                                    XlsxReport1.Cell("**項目", cellX, cellY).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(PI_row(.fieldNm))))
                                 Case Else
                                     Select Case .cellType
                                         Case ProductionDetailReport.enmCellType.LeftTxt, ProductionDetailReport.enmCellType.RightTxt, ProductionDetailReport.enmCellType.CenterTxt

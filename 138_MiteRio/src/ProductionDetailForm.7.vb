@@ -5,7 +5,7 @@ Imports VBReport.Report.ReportEventArgs
 Imports VBReport.Report.ReportEnumerations
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "画面初期化"
 
@@ -118,8 +118,8 @@ Partial Public Class ProductionDetailForm
         ' Quantity decimals come from settings. FormatStr and SyosuKeta are taken from the same
         ' SUR setting pair, as in every quantity column here, so the format string and the digit
         ' count agree.
-        typExp.FormatStr = AppSettings.gstrFmtSurSyosuDisp         '編集コード
-        typExp.SyosuKeta = AppSettings.gKetaSUR_SYOSU_DISP
+        typExp.FormatStr = FK01.gstrFmtSurSyosuDisp         '編集コード
+        typExp.SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 重量
@@ -130,8 +130,8 @@ Partial Public Class ProductionDetailForm
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral 'Excelデータ属性
         ' Weight takes its own JUR setting pair, separate from quantity, so the two can show
         ' different numbers of decimals.
-        typExp.FormatStr = AppSettings.gstrFmtJurSyosuDisp         '編集コード
-        typExp.SyosuKeta = AppSettings.gKetaJUR_SYOSU_DISP
+        typExp.FormatStr = FK01.gstrFmtJurSyosuDisp         '編集コード
+        typExp.SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 受入単価
@@ -142,8 +142,8 @@ Partial Public Class ProductionDetailForm
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral 'Excelデータ属性
         ' The unit price uses the TANKA setting pair. The material unit price below uses the same
         ' pair, so the two price columns stay consistent.
-        typExp.FormatStr = AppSettings.gstrFmtTankaSyosuDisp               '編集コード
-        typExp.SyosuKeta = AppSettings.gKetaTANKA_SYOSU_DISP
+        typExp.FormatStr = FK01.gstrFmtTankaSyosuDisp               '編集コード
+        typExp.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 受入金額
@@ -263,7 +263,7 @@ Partial Public Class ProductionDetailForm
         ' Unlike the category columns further down, these six code and name pairs are always
         ' added. Only the header text depends on gstrHIN_BNR1 to gstrHIN_BNR6. If a setting is
         ' empty, the header is just "完成品_" followed by "コード" or "名".
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR1 & "コード" 'ヘッダタイトル
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR1 & "コード" 'ヘッダタイトル
         typExp.SqlColNm = "KanHN.HIN_BNR_CD1 AS KAN_HIN_BNR_CD1 "          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD1"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -271,7 +271,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo1名称
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR1 & "名"
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR1 & "名"
         typExp.SqlColNm = "IsNull(KanHNB1.HIN_BNR_NM, '') AS KAN_HIN_BNR_NM1 " 'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_NM1"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -279,7 +279,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo2
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR2 & "コード" 'ヘッダタイトル
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR2 & "コード" 'ヘッダタイトル
         typExp.SqlColNm = "HN.HIN_BNR_CD2 AS KAN_HIN_BNR_CD2"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD2"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -287,7 +287,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo2名称
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR2 & "名"
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR2 & "名"
         typExp.SqlColNm = "IsNull(KanHNB2.HIN_BNR_NM, '') AS KAN_HIN_BNR_NM2 " 'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_NM2"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -295,7 +295,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo3
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR3 & "コード" 'ヘッダタイトル
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR3 & "コード" 'ヘッダタイトル
         typExp.SqlColNm = "KanHN.HIN_BNR_CD3 AS KAN_HIN_BNR_CD3"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD3"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -303,7 +303,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo3名称
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR3 & "名"
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR3 & "名"
         typExp.SqlColNm = "IsNull(KanHNB3.HIN_BNR_NM, '') AS KAN_HIN_BNR_NM3 " 'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_NM3"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -311,7 +311,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo4
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR4 & "コード" 'ヘッダタイトル
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR4 & "コード" 'ヘッダタイトル
         typExp.SqlColNm = "KanHN.HIN_BNR_CD4 AS KAN_HIN_BNR_CD4"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD4"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -319,7 +319,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo4名称
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR4 & "名"
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR4 & "名"
         typExp.SqlColNm = "IsNull(KanHNB4.HIN_BNR_NM, '') AS KAN_HIN_BNR_NM4 " 'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_NM4"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -327,7 +327,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo5
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR5 & "コード" 'ヘッダタイトル
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR5 & "コード" 'ヘッダタイトル
         typExp.SqlColNm = "HN.HIN_BNR_CD5 AS KAN_HIN_BNR_CD5"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD5"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -335,7 +335,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo5名称
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR5 & "名"
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR5 & "名"
         typExp.SqlColNm = "IsNull(KanHNB5.HIN_BNR_NM, '') AS KAN_HIN_BNR_NM5 " 'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_NM5"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -343,7 +343,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo6
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR6 & "コード" 'ヘッダタイトル
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR6 & "コード" 'ヘッダタイトル
         typExp.SqlColNm = "HN.HIN_BNR_CD6 AS KAN_HIN_BNR_CD6"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD6"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -351,7 +351,7 @@ Partial Public Class ProductionDetailForm
 
         '-- 完成品_addNo6名称
         typExp = New ExportColumns.gtypExpCol
-        typExp.JpnColNm = "完成品_" & AppSettings.gstrHIN_BNR6 & "名"
+        typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR6 & "名"
         typExp.SqlColNm = "IsNull(KanHNB6.HIN_BNR_NM, '') AS KAN_HIN_BNR_NM6 " 'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_NM6"            'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -384,7 +384,7 @@ Partial Public Class ProductionDetailForm
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 倉庫コード
-        If AppSettings.gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then
+        If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             ' These two columns are added only when gunyUSE_SOUKO is Ari. When they are left out,
             ' every later entry sits two places earlier in the list.
             typExp = New ExportColumns.gtypExpCol
@@ -423,7 +423,7 @@ Partial Public Class ProductionDetailForm
         typExp = New ExportColumns.gtypExpCol
         ' The header suffix comes from gstrKIKAKU_TITLE, so this title follows the configured
         ' label and not a fixed word.
-        typExp.JpnColNm = "材料" & AppSettings.gstrKIKAKU_TITLE   'ヘッダタイトル
+        typExp.JpnColNm = "材料" & FK01.gstrKIKAKU_TITLE   'ヘッダタイトル
         typExp.SqlColNm = "B.KIKAKU "                   'SELECT文の編集
         typExp.SaveColNm = "KIKAKU"                     'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText 'Excelデータ属性
@@ -472,8 +472,8 @@ Partial Public Class ProductionDetailForm
         typExp.SqlColNm = "B.KOUSEI_SUR "                       'SELECT文の編集
         typExp.SaveColNm = "KOUSEI_SUR"                        'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral 'Excelデータ属性
-        typExp.FormatStr = AppSettings.gstrFmtSurSyosuDisp         '編集コード
-        typExp.SyosuKeta = AppSettings.gKetaSUR_SYOSU_DISP
+        typExp.FormatStr = FK01.gstrFmtSurSyosuDisp         '編集コード
+        typExp.SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 所要数量
@@ -484,8 +484,8 @@ Partial Public Class ProductionDetailForm
         typExp.SqlColNm = "B.SUR "                       'SELECT文の編集
         typExp.SaveColNm = "SUR"                        'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral 'Excelデータ属性
-        typExp.FormatStr = AppSettings.gstrFmtSurSyosuDisp         '編集コード
-        typExp.SyosuKeta = AppSettings.gKetaSUR_SYOSU_DISP
+        typExp.FormatStr = FK01.gstrFmtSurSyosuDisp         '編集コード
+        typExp.SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 単位名
@@ -503,8 +503,8 @@ Partial Public Class ProductionDetailForm
         typExp.SqlColNm = "B.JUR "                       'SELECT文の編集
         typExp.SaveColNm = "JUR"                        'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral 'Excelデータ属性
-        typExp.FormatStr = AppSettings.gstrFmtJurSyosuDisp         '編集コード
-        typExp.SyosuKeta = AppSettings.gKetaJUR_SYOSU_DISP
+        typExp.FormatStr = FK01.gstrFmtJurSyosuDisp         '編集コード
+        typExp.SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 重量単位名
@@ -521,8 +521,8 @@ Partial Public Class ProductionDetailForm
         typExp.SqlColNm = "B.TANKA "                       'SELECT文の編集
         typExp.SaveColNm = "TANKA"                        'データベース保存名称
         typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlGeneral 'Excelデータ属性
-        typExp.FormatStr = AppSettings.gstrFmtTankaSyosuDisp         '編集コード
-        typExp.SyosuKeta = AppSettings.gKetaTANKA_SYOSU_DISP
+        typExp.FormatStr = FK01.gstrFmtTankaSyosuDisp         '編集コード
+        typExp.SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
         ExportColumns.gusrFK12_ColEdit.Add(typExp)
 
         '-- 払出金額
@@ -571,45 +571,45 @@ Partial Public Class ProductionDetailForm
         ' Each category column is added only when its title setting is not empty. The five
         ' settings are checked on their own, so any subset can appear. For example, if only titles
         ' 1 and 3 are set, you get two columns, HIN_KBN1 then HIN_KBN3.
-        If AppSettings.gstrHIN_KBN1 <> "" Then
+        If FK01.gstrHIN_KBN1 <> "" Then
             typExp = New ExportColumns.gtypExpCol
-            typExp.JpnColNm = "材料_商品区分." & AppSettings.gstrHIN_KBN1            'ヘッダタイトル
+            typExp.JpnColNm = "材料_商品区分." & FK01.gstrHIN_KBN1            'ヘッダタイトル
             typExp.SqlColNm = "HN.HIN_KBN1 "                                                'SELECT文の編集
             typExp.SaveColNm = "HIN_KBN1"                                                  'データベース保存名称
             typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText                            'Excelデータ属性
             ExportColumns.gusrFK12_ColEdit.Add(typExp)
         End If
 
-        If AppSettings.gstrHIN_KBN2 <> "" Then
+        If FK01.gstrHIN_KBN2 <> "" Then
             typExp = New ExportColumns.gtypExpCol
-            typExp.JpnColNm = "材料_商品区分." & AppSettings.gstrHIN_KBN2            'ヘッダタイトル
+            typExp.JpnColNm = "材料_商品区分." & FK01.gstrHIN_KBN2            'ヘッダタイトル
             typExp.SqlColNm = "HN.HIN_KBN2 "                                                'SELECT文の編集
             typExp.SaveColNm = "HIN_KBN2"                                                  'データベース保存名称
             typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText                            'Excelデータ属性
             ExportColumns.gusrFK12_ColEdit.Add(typExp)
         End If
 
-        If AppSettings.gstrHIN_KBN3 <> "" Then
+        If FK01.gstrHIN_KBN3 <> "" Then
             typExp = New ExportColumns.gtypExpCol
-            typExp.JpnColNm = "材料_商品区分." & AppSettings.gstrHIN_KBN3            'ヘッダタイトル
+            typExp.JpnColNm = "材料_商品区分." & FK01.gstrHIN_KBN3            'ヘッダタイトル
             typExp.SqlColNm = "HN.HIN_KBN3 "                                                'SELECT文の編集
             typExp.SaveColNm = "HIN_KBN3"                                                  'データベース保存名称
             typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText                            'Excelデータ属性
             ExportColumns.gusrFK12_ColEdit.Add(typExp)
         End If
 
-        If AppSettings.gstrHIN_KBN4 <> "" Then
+        If FK01.gstrHIN_KBN4 <> "" Then
             typExp = New ExportColumns.gtypExpCol
-            typExp.JpnColNm = "材料_商品区分." & AppSettings.gstrHIN_KBN4            'ヘッダタイトル
+            typExp.JpnColNm = "材料_商品区分." & FK01.gstrHIN_KBN4            'ヘッダタイトル
             typExp.SqlColNm = "HN.HIN_KBN4 "                                                'SELECT文の編集
             typExp.SaveColNm = "HIN_KBN4"                                                  'データベース保存名称
             typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText                            'Excelデータ属性
             ExportColumns.gusrFK12_ColEdit.Add(typExp)
         End If
 
-        If AppSettings.gstrHIN_KBN5 <> "" Then
+        If FK01.gstrHIN_KBN5 <> "" Then
             typExp = New ExportColumns.gtypExpCol
-            typExp.JpnColNm = "材料_商品区分." & AppSettings.gstrHIN_KBN5            'ヘッダタイトル
+            typExp.JpnColNm = "材料_商品区分." & FK01.gstrHIN_KBN5            'ヘッダタイトル
             typExp.SqlColNm = "HN.HIN_KBN5 "                                                'SELECT文の編集
             typExp.SaveColNm = "HIN_KBN5"                                                  'データベース保存名称
             typExp.XlsDataType = ExportColumns.enmExpExcelFormat.xlText                            'Excelデータ属性

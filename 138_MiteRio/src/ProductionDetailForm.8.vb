@@ -10,7 +10,7 @@ Imports VBReport.Shared
 Imports OfficeOpenXml
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
     '------------------------------------------------------------------------
     '機能　　　：　生産明細表画面
     '------------------------------------------------------------------------
@@ -290,7 +290,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------倉庫コード・倉庫略名------------------------
-        If gunyUSE_SOUKO = AppDefinitions.genmKyokaKbn.Ari Then
+        If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             ' This column exists only when warehouses are in use, so every later column shifts by
             ' one position depending on that setting. Dataset column positions must follow the
             ' same condition.
@@ -603,11 +603,11 @@ Partial Public Class ProductionDetailForm
                             strWork = Replace(dr(intDSCol), vbCrLf, " ")
                             Select Case gusrFK12_ColSelect(intCol).XlsDataType
                                 Case enmExpExcelFormat.xlYm, enmExpExcelFormat.xlYmd '日付
-                                    wSheet.Cells(wRIdx, intCol + 1).Value = DateFormatUtil.Com06_DayFmt(strWork)
+                                    wSheet.Cells(wRIdx, intCol + 1).Value = Com06.Com06_DayFmt(strWork)
                                 Case enmExpExcelFormat.xl99ToDD
                                     ' xl99ToDD values pass through Com06_99toDD first and are then
                                     ' formatted the same way as the xlYm and xlYmd columns.
-                                    wSheet.Cells(wRIdx, intCol + 1).Value = DateFormatUtil.Com06_DayFmt(DateFormatUtil.Com06_99toDD(strWork))
+                                    wSheet.Cells(wRIdx, intCol + 1).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(strWork))
                                 Case Else
                                     wSheet.Cells(wRIdx, intCol + 1).Value = strWork
                             End Select

@@ -1,7 +1,7 @@
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナーで必要です。

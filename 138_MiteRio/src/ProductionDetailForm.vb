@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class ProductionDetailForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer
@@ -68,7 +68,7 @@ Partial Public Class ProductionDetailForm
     Private Const C_PRDINP_PGID As String = "D61"
 
     ''' <summary> PRDINP_EXENAME </summary>
-    Private Const C_PRDINP_EXENAME As String = "SeldaFen_D61.exe"
+    Private Const C_PRDINP_EXENAME As String = "FkHb_D61.exe"
 
     ''' <summary> EXP_FMT_FILE_NM </summary>
     Private Const C_EXP_FMT_FILE_NM As String = "\wk_生産明細表ExpFmt.txt"

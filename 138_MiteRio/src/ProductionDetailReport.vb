@@ -2449,7 +2449,7 @@ Module ProductionDetailReport
                         .LineCount = 2
                         ' The office is preset to the login office only when that setting is
                         ' chosen.
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("伝票No"))
@@ -2486,7 +2486,7 @@ Module ProductionDetailReport
                         .Key(2) = "出庫日"
                         .Key(3) = ""
                         .LineCount = 2
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("伝票No"))
@@ -2523,7 +2523,7 @@ Module ProductionDetailReport
                         .Key(2) = "入庫日"
                         .Key(3) = ""
                         .LineCount = 1
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("伝票No"))
@@ -2548,7 +2548,7 @@ Module ProductionDetailReport
                         .Key(2) = "出庫日"
                         .Key(3) = ""
                         .LineCount = 1
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .AddHyoji(1, MakeCellDef("伝票No"))
@@ -2572,7 +2572,7 @@ Module ProductionDetailReport
                         .Key(1) = "完成品"
                         .Key(2) = ""
                         .Key(3) = ""
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         ' Summary layouts set only Key(1), so SetOtherValue adds just the
@@ -2588,7 +2588,7 @@ Module ProductionDetailReport
                         .Key(1) = "材料"
                         .Key(2) = ""
                         .Key(3) = ""
-                        If gunyKNSK_INIT_JIGYOU = AppDefinitions.genmKnskInitJigyou.LoginJigyou Then
+                        If gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                             .JigyouCd = gstrInpJigyou
                         End If
                         .SyukeiGokei = True

@@ -8,8 +8,8 @@ Public Class CLS_M31_TokskBnr
 
     Private Const C_CLASS_NAME As String = "CLS_M31_TokskBnr"
 
-    Public _dataAccess As DatabaseAccess
-    Sub New(ByRef PI_Com01 As DatabaseAccess)
+    Public _dataAccess As Com01
+    Sub New(ByRef PI_Com01 As Com01)
 
         ' The data access object is required. Every method runs its SQL through it and depends on
         ' its open transaction.
@@ -37,7 +37,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "GetTokskBnr"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
         Dim typData As New MasterDefs.BannerRecord
@@ -65,9 +65,9 @@ Public Class CLS_M31_TokskBnr
             If Com01Err < 0 Then
                 PO_ErrMsg = "得意先分類マスタの読み込みに失敗しました。"
                 Exit Function
-            ElseIf Com01Err = DatabaseDefs.Com01Err.Inv Then
+            ElseIf Com01Err = Com01Def.Com01Err.Inv Then
                 ' Inv is passed back to the caller as the return value, with no error message.
-                GetTokskBnr = DatabaseDefs.Com01Err.Inv
+                GetTokskBnr = Com01Def.Com01Err.Inv
                 ds.Dispose()
                 ds = Nothing
                 Exit Function
@@ -86,8 +86,8 @@ Public Class CLS_M31_TokskBnr
             ds.Dispose()
             ds = Nothing
 
-            If Com01Err = DatabaseDefs.Com01Err.Inv Then
-                GetTokskBnr = DatabaseDefs.Com01Err.Inv
+            If Com01Err = Com01Def.Com01Err.Inv Then
+                GetTokskBnr = Com01Def.Com01Err.Inv
                 Exit Function
             End If
 
@@ -162,7 +162,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "GetTokskBnr"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
 
         GetTokskBnr = -255
@@ -184,10 +184,10 @@ Public Class CLS_M31_TokskBnr
             If Com01Err < 0 Then
                 PO_ErrMsg = "得意先分類マスタの読み込みに失敗しました。"
                 Exit Function
-            ElseIf Com01Err = DatabaseDefs.Com01Err.Inv Then
+            ElseIf Com01Err = Com01Def.Com01Err.Inv Then
                 ' Inv is passed back to the caller as the return value, with no error message, as
                 ' in the list overload.
-                GetTokskBnr = DatabaseDefs.Com01Err.Inv
+                GetTokskBnr = Com01Def.Com01Err.Inv
                 Exit Function
             End If
 
@@ -254,7 +254,7 @@ Public Class CLS_M31_TokskBnr
         End If
         ' The company condition is always last. It closes the WHERE clause after each optional
         ' condition, which ends in "AND". It also keeps every read to the current company.
-        strSql += " TKB.KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+        strSql += " TKB.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
         ' Rows come back sorted by category, then code. GetOneTokskBnr takes the first row of this
         ' order.
         strSql += "ORDER BY TKB.TOKSK_BNR_KBN, TKB.TOKSK_BNR_CD ASC "
@@ -296,7 +296,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "GetOneTokskBnr"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
 
@@ -318,9 +318,9 @@ Public Class CLS_M31_TokskBnr
             If Com01Err < 0 Then
                 PO_ErrMsg = "得意先分類マスタの読み込みに失敗しました。"
                 Exit Function
-            ElseIf Com01Err = DatabaseDefs.Com01Err.Inv Then
+            ElseIf Com01Err = Com01Def.Com01Err.Inv Then
                 ' Inv returns before Rows(0) is read.
-                GetOneTokskBnr = DatabaseDefs.Com01Err.Inv
+                GetOneTokskBnr = Com01Def.Com01Err.Inv
                 ds.Dispose()
                 ds = Nothing
                 Exit Function
@@ -369,7 +369,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "AddBnr"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
 
         Dim strSql As String
 
@@ -387,7 +387,7 @@ Public Class CLS_M31_TokskBnr
                 'トランザクション開始
                 Com01Err = _dataAccess.BeginTrans()
 
-                If Com01Err <> DatabaseDefs.Com01Err.Ok Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -410,11 +410,11 @@ Public Class CLS_M31_TokskBnr
             strSql += " INPMAN, "                       '入力こまん
             strSql += " CNTER "                         'カウンタ
             strSql += ") VALUES ("
-            strSql += "'" & AppGlobals.gstrKaiCd & "', "
+            strSql += "'" & FK01.gstrKaiCd & "', "
             strSql += "'" & FncSqlStr(PI_AddStruct.KBN) & "', "
             strSql += "'" & FncSqlStr(PI_AddStruct.CD) & "', "
             '--2015.04.03 修正　START --------------------------------------------------------------------------
-            strSql += "N'" & SqlFormatter.Com06_ForSql(PI_AddStruct.NM, False) & "', "
+            strSql += "N'" & Com06.Com06_ForSql(PI_AddStruct.NM, False) & "', "
             '--2015.04.03 修正　 END --------------------------------------------------------------------------
             '--2018.09.03 修正　START --------------------------------------------------------------------------
             If PI_AddStruct.TRK_YMD <> "" Then
@@ -422,12 +422,12 @@ Public Class CLS_M31_TokskBnr
                 ' made by SetToStruct. A blank one takes GetSvrTime(False).
                 strSql += "'" & FncSqlStr(PI_AddStruct.TRK_YMD) & "', "
             Else
-                strSql += " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSql += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             If PI_AddStruct.MNT_YMD <> "" Then
                 strSql += "'" & FncSqlStr(PI_AddStruct.MNT_YMD) & "', "
             Else
-                strSql += " '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSql += " '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             '--2018.09.03 修正　 END --------------------------------------------------------------------------
             strSql += "'" & FncSqlStr(PI_AddStruct.INPMAN) & "', "
@@ -438,19 +438,19 @@ Public Class CLS_M31_TokskBnr
             Com01Err = _dataAccess.RunSql(strSql, 0)
             ' Return codes: -100 for a duplicate key, -115 when the row is locked by another
             ' process, -255 for any other failure or exception.
-            If Com01Err = DatabaseDefs.Com01Err.PrKeyErr Then
+            If Com01Err = Com01Def.Com01Err.PrKeyErr Then
                 PO_ErrMsg = "他の端末または他の処理で同じ主キーをもつデータが登録されたため登録できませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_AddStruct.KBN & "]、" _
                                       & "得意先分類コード[" & PI_AddStruct.CD & "])"
                 FncInsert = -100
                 Exit Function
-            ElseIf Com01Err = DatabaseDefs.Com01Err.LockErr Then
+            ElseIf Com01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_AddStruct.KBN & "]、" _
                                       & "得意先分類コード[" & PI_AddStruct.CD & "])"
                 FncInsert = -115
                 Exit Function
-            ElseIf Com01Err <> DatabaseDefs.Com01Err.Ok Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "得意先分類マスタの追加に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_AddStruct.KBN & "]、" _
                                       & "得意先分類コード[" & PI_AddStruct.CD & "])"
@@ -504,7 +504,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "SetBnr"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
 
         Dim BlnTran As Boolean = False
@@ -521,7 +521,7 @@ Public Class CLS_M31_TokskBnr
                 'トランザクション開始
                 Com01Err = _dataAccess.BeginTrans()
 
-                If Com01Err <> DatabaseDefs.Com01Err.Ok Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -535,7 +535,7 @@ Public Class CLS_M31_TokskBnr
             IntLockRet = FncLockMyRec(PI_UpdStruct.KBN, PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
             ' The record is locked and its counter checked before the UPDATE is built. Any nonzero
             ' result from FncLockMyRec is returned as it is, with PO_ErrMsg already set.
-            If IntLockRet <> DatabaseDefs.Com01Err.Ok Then
+            If IntLockRet <> Com01Def.Com01Err.Ok Then
                 FncUpdate = IntLockRet
                 Exit Function
             End If
@@ -545,7 +545,7 @@ Public Class CLS_M31_TokskBnr
             strSql = "UPDATE M31_TOKSK_BNR SET "
             ' The N prefix sends the name as a Unicode literal. The name is escaped with
             ' SqlFormatter.Com06_ForSql, while keys and dates use FncSqlStr.
-            strSql += " TOKSK_BNR_NM = N'" & SqlFormatter.Com06_ForSql(PI_UpdStruct.NM, False) & "', "
+            strSql += " TOKSK_BNR_NM = N'" & Com06.Com06_ForSql(PI_UpdStruct.NM, False) & "', "
 
             '--2018.09.03 修正　START --------------------------------------------------------------------------
             If PI_UpdStruct.MNT_YMD <> "" Then
@@ -553,7 +553,7 @@ Public Class CLS_M31_TokskBnr
                 ' and the company are never changed by an update.
                 strSql += " MNT_YMD = '" & FncSqlStr(PI_UpdStruct.MNT_YMD) & "', "
             Else
-                strSql += " MNT_YMD = '" & AppGlobals.gcnnMain.GetSvrTime(False) & "',"
+                strSql += " MNT_YMD = '" & FK01.gcnnMain.GetSvrTime(False) & "',"
             End If
             '--2018.09.03 修正　 END --------------------------------------------------------------------------
             strSql += " INPMAN = '" & FncSqlStr(PI_UpdStruct.INPMAN) & "', "
@@ -564,17 +564,17 @@ Public Class CLS_M31_TokskBnr
             strSql += "WHERE "
             strSql += " TOKSK_BNR_KBN = '" & FncSqlStr(PI_UpdStruct.KBN) & "' AND "
             strSql += " TOKSK_BNR_CD = '" & FncSqlStr(PI_UpdStruct.CD) & "' AND "
-            strSql += " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSql += " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
             '-- シングルクォーテーション対応 end -----
 
             Com01Err = _dataAccess.RunSql(strSql, IntRecCnt)
-            If Com01Err = DatabaseDefs.Com01Err.LockErr Then
+            If Com01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_UpdStruct.KBN & "]、" _
                                       & "得意先分類コード[" & PI_UpdStruct.CD & "])"
                 FncUpdate = -115
                 Exit Function
-            ElseIf Com01Err <> DatabaseDefs.Com01Err.Ok Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "得意先分類マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_UpdStruct.KBN & "]、" _
                                       & "得意先分類コード[" & PI_UpdStruct.CD & "])"
@@ -636,7 +636,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "FncDelete"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
 
         Dim BlnTran As Boolean = False
@@ -655,7 +655,7 @@ Public Class CLS_M31_TokskBnr
             ' message.
             If iRet < 0 Then
                 Exit Function
-            ElseIf iRet = DatabaseDefs.Com01Err.Inv Then
+            ElseIf iRet = Com01Def.Com01Err.Inv Then
                 ' -105 is returned only when FncDeleteCheck itself returns Inv.
                 FncDelete = -105
                 Exit Function
@@ -666,7 +666,7 @@ Public Class CLS_M31_TokskBnr
                 'トランザクション開始
                 Com01Err = _dataAccess.BeginTrans()
 
-                If Com01Err <> DatabaseDefs.Com01Err.Ok Then
+                If Com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Function
                 End If
@@ -678,7 +678,7 @@ Public Class CLS_M31_TokskBnr
             'レコードをロックする
             IntLockRet = FncLockMyRec(PI_Kbn, PI_Cd, PO_ErrMsg, -1)
             ' Deletion locks without a counter check, so the row is removed whatever its CNTER is.
-            If IntLockRet <> DatabaseDefs.Com01Err.Ok Then
+            If IntLockRet <> Com01Def.Com01Err.Ok Then
                 FncDelete = IntLockRet
                 Exit Function
             End If
@@ -689,17 +689,17 @@ Public Class CLS_M31_TokskBnr
             strSql += "WHERE " & _
                       " TOKSK_BNR_KBN = '" & FncSqlStr(PI_Kbn) & "' AND " & _
                       " TOKSK_BNR_CD = '" & FncSqlStr(PI_Cd) & "' AND " & _
-                      " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                      " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             Com01Err = _dataAccess.RunSql(strSql, 0)
             ' A lock conflict during the DELETE returns -115. Other failures keep -255.
-            If Com01Err = DatabaseDefs.Com01Err.LockErr Then
+            If Com01Err = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末または他の処理で処理中のため、更新処理ができませんでした。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_Kbn & "]、" _
                                       & "得意先分類コード[" & PI_Cd & "])"
                 FncDelete = -115
                 Exit Function
-            ElseIf Com01Err <> DatabaseDefs.Com01Err.Ok Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "得意先分類マスタの更新に失敗しました。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_Kbn & "]、" _
                                       & "得意先分類コード[" & PI_Cd & "])"
@@ -755,7 +755,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "LockMyRec"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
 
@@ -772,11 +772,11 @@ Public Class CLS_M31_TokskBnr
             strSql += "WHERE " & _
                       " TOKSK_BNR_KBN = '" & FncSqlStr(PI_Kbn) & "' AND " & _
                       " TOKSK_BNR_CD = '" & FncSqlStr(PI_Cd) & "' AND " & _
-                      " KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+                      " KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ds = New DataSet
             Com01Err = _dataAccess.ExecuteAdapter(strSql, ds, "")
-            If Com01Err = DatabaseDefs.Com01Err.Ok Then
+            If Com01Err = Com01Def.Com01Err.Ok Then
                 ' A value of -1 turns the counter comparison off. FncDelete passes -1 and
                 ' FncUpdate passes the counter read with the record. A different stored counter
                 ' means another process changed the row since it was read, and that returns -100.
@@ -791,14 +791,14 @@ Public Class CLS_M31_TokskBnr
                     End If
                 End If
 
-            ElseIf Com01Err = DatabaseDefs.Com01Err.LockErr Then
+            ElseIf Com01Err = Com01Def.Com01Err.LockErr Then
                 ' A lock conflict found here returns -255, not the -115 that RunSql lock errors
                 ' give in FncUpdate and FncDelete.
                 PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_Kbn & "]、" _
                                       & "得意先分類コード[" & PI_Cd & "])"
                 Exit Function
-            ElseIf Com01Err = DatabaseDefs.Com01Err.Inv Then
+            ElseIf Com01Err = Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = "他の端末または他の処理により削除されています。"
                 PO_ErrMsg = PO_ErrMsg & "(得意先分類マスタ　得意先分類区分[" & PI_Kbn & "]、" _
                                       & "得意先分類コード[" & PI_Cd & "])"
@@ -855,7 +855,7 @@ Public Class CLS_M31_TokskBnr
 
         Const C_THIS_METHOD_NAME As String = "FncDeleteCheck"
 
-        Dim Com01Err As DatabaseDefs.Com01Err
+        Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
         Dim Field As String, Table As String, TableNm As String
@@ -896,20 +896,20 @@ Public Class CLS_M31_TokskBnr
 
             strSql = ""
             strSql = "SELECT " & Field & " FROM " & Table & " WHERE " & Field & " = '" & FncSqlStr(PI_DelCd) & "' "
-            strSql += " AND KAISYA_CD = '" & AppGlobals.gstrKaiCd & "' "
+            strSql += " AND KAISYA_CD = '" & FK01.gstrKaiCd & "' "
 
             ds = New DataSet
             Com01Err = _dataAccess.ExecuteAdapter(strSql, ds, "")
             ' An Ok result is taken to mean the classification is used by the customer master,
             ' which blocks the delete. Only Inv lets FncDeleteCheck return 0. Every other outcome
             ' returns -255 with a message.
-            If Com01Err = DatabaseDefs.Com01Err.Ok Then
+            If Com01Err = Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "この得意先分類は" & TableNm & "で使用されているため削除できません(得意先分類区分[" & PI_DelKbn & "]、得意先分類コード[" & PI_DelCd & "])"
 
                 Exit Function
 
-            ElseIf Com01Err <> DatabaseDefs.Com01Err.Inv Then
+            ElseIf Com01Err <> Com01Def.Com01Err.Inv Then
                 PO_ErrMsg = TableNm & "での使用チェックに失敗しました(得意先分類区分[" & PI_DelKbn & "]、得意先分類コード[" & PI_DelCd & "])"
                 Exit Function
             End If

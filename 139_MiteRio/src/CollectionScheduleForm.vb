@@ -148,7 +148,7 @@ Public Class CollectionScheduleForm
                 ' carries on to reload the list from the database.
                 If SettlementDataAccess.DeleteKaisyuData(m_TaisyoCd, CInt(m_ds.Tables(0).Rows(RowNr)("DATA_NO")), _
                                          CStr(m_ds.Tables(0).Rows(RowNr)("SIME_YMD")), CStr(m_ds.Tables(0).Rows(RowNr)("KAISYU_YMD")), _
-                                         CType(m_ds.Tables(0).Rows(RowNr)("KAISYU_SYU_FL"), SettlementDefinitions.genmKaisyuSyuFl), ErrMsg) < 0 Then
+                                         CType(m_ds.Tables(0).Rows(RowNr)("KAISYU_SYU_FL"), FKDef.genmKaisyuSyuFl), ErrMsg) < 0 Then
                     Exit Sub
                 End If
                 ' The group name is taken from the label because Load does not keep it. The
@@ -160,7 +160,7 @@ Public Class CollectionScheduleForm
             Else
                 If SettlementDataAccess.DeleteKesaiData(m_TaisyoCd, CInt(m_ds.Tables(0).Rows(RowNr)("DATA_NO")), _
                                          CStr(m_ds.Tables(0).Rows(RowNr)("SIME_YMD")), CStr(m_ds.Tables(0).Rows(RowNr)("KAISYU_YMD")), _
-                                         CType(m_ds.Tables(0).Rows(RowNr)("KAISYU_SYU_FL"), SettlementDefinitions.genmKaisyuSyuFl), ErrMsg) < 0 Then
+                                         CType(m_ds.Tables(0).Rows(RowNr)("KAISYU_SYU_FL"), FKDef.genmKaisyuSyuFl), ErrMsg) < 0 Then
                     Exit Sub
                 End If
                 If SettlementDataAccess.GetKesaiData(m_TaisyoCd, m_ds, ErrMsg) <> 0 Then
@@ -232,7 +232,7 @@ Public Class CollectionScheduleForm
                 Spread.ActiveSheet.Columns(enmCol.KaisyuKin).Label = "決済予定額"
                 ' The accounts-payable and unpaid breakdown columns appear only in the payment
                 ' list, and only when the unpaid option is Ari.
-                If AppGlobals.gunyMIHARAI_OPTION = SettlementDefinitions.genmMiharaiOption.Ari Then
+                If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     Spread.ActiveSheet.Columns(enmCol.UtiKaikakeKin).Visible = True
                     Spread.ActiveSheet.Columns(enmCol.UtiMiharaiKin).Visible = True
                 Else
@@ -293,7 +293,7 @@ Public Class CollectionScheduleForm
                 If i <> 0 AndAlso sheet1.Cells(i - 1, enmCol.SimeYmd_NoDisp).Text = CStr(tbl.Rows(i)("SIME_YMD")) Then
                     sheet1.Cells(i, enmCol.SimeYmd).Text = ""
                 Else
-                    sheet1.Cells(i, enmCol.SimeYmd).Text = SqlFormatter.Com06_DayFmt(SqlFormatter.Com06_99toDD(CStr(tbl.Rows(i)("SIME_YMD"))))
+                    sheet1.Cells(i, enmCol.SimeYmd).Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(tbl.Rows(i)("SIME_YMD"))))
                 End If
                 sheet1.Cells(i, enmCol.DataNo).Text = CStr(tbl.Rows(i)("DATA_NO"))
                 ' A slip number of "0" means no slip and is shown blank.
@@ -302,7 +302,7 @@ Public Class CollectionScheduleForm
                 Else
                     sheet1.Cells(i, enmCol.DenNo).Text = CStr(tbl.Rows(i)("DEN_NO"))
                 End If
-                sheet1.Cells(i, enmCol.KaisyuYmd).Text = SqlFormatter.Com06_DayFmt(SqlFormatter.Com06_99toDD(CStr(tbl.Rows(i)("KAISYU_YMD"))))
+                sheet1.Cells(i, enmCol.KaisyuYmd).Text = Com06.Com06_DayFmt(Com06.Com06_99toDD(CStr(tbl.Rows(i)("KAISYU_YMD"))))
                 sheet1.Cells(i, enmCol.KaisyuSyuFl).Text = CStr(tbl.Rows(i)("KAISYU_SYU_FL"))
                 sheet1.Cells(i, enmCol.KaisyuSyuNm).Text = CStr(tbl.Rows(i)("KAISYU_SYU_NM"))
                 sheet1.Cells(i, enmCol.KaisyuKin).Value = CDec(tbl.Rows(i)("KAISYU_KIN"))

@@ -3,7 +3,7 @@ Imports System.Collections.Generic
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
     ''' <summary>
     ''' 弥生補助（摘要）チェック・未使用登録
     ''' </summary>

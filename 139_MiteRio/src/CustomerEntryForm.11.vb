@@ -2,7 +2,7 @@ Imports MiteRio.SettlementDefinitions
 Imports MiteRio.MasterDefs
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "変数定義"
 
@@ -146,7 +146,7 @@ Partial Public Class CustomerEntryForm
                                     typToksk.YAYOI_HJO = .Cells(R, 113).Text '弥生補助科目コード
                                     typToksk.BUGYO_TORISK = .Cells(R, 114).Text '奉行取引先
                                     typToksk.DAIJIN_HJO = .Cells(R, 115).Text '大臣補助科目コード
-                                    typToksk.INPMAN = AppGlobals.gstrInpMan
+                                    typToksk.INPMAN = FK01.gstrInpMan
                                     typToksk.CNTER = CInt(.Cells(R, 123).Value) 'カウンタ
                                 End If
 
@@ -155,13 +155,13 @@ Partial Public Class CustomerEntryForm
                                     Case defKousin.Del
                                         ' For a delete, JIGYOU_CD was not read from the row, so
                                         ' the log shows whatever Initialize left in it.
-                                        AppGlobals.FK01_WriteOpeLog("登録", "削除, 事業所コード：" & typToksk.JIGYOU_CD & _
+                                        FK01.FK01_WriteOpeLog("登録", "削除, 事業所コード：" & typToksk.JIGYOU_CD & _
                                                          ", 得意先コード:" & typToksk.CD)
                                     Case defKousin.Upd
-                                        AppGlobals.FK01_WriteOpeLog("登録", "更新, 事業所コード：" & typToksk.JIGYOU_CD & _
+                                        FK01.FK01_WriteOpeLog("登録", "更新, 事業所コード：" & typToksk.JIGYOU_CD & _
                                                          ", 得意先コード:" & typToksk.CD)
                                     Case defKousin.Add
-                                        AppGlobals.FK01_WriteOpeLog("登録", "追加, 事業所コード：" & typToksk.JIGYOU_CD & _
+                                        FK01.FK01_WriteOpeLog("登録", "追加, 事業所コード：" & typToksk.JIGYOU_CD & _
                                                          ", 得意先コード:" & typToksk.CD)
                                 End Select
 
@@ -293,16 +293,16 @@ Partial Public Class CustomerEntryForm
                     ' The code is right-aligned to four characters, so "12" becomes "  12". A
                     ' longer code is kept as it is.
                     typToksk.DAIJIN_HJO = ProxyRemarkBox.Text.PadLeft(4)      '大臣補助科目コード
-                    typToksk.INPMAN = AppGlobals.gstrInpMan
+                    typToksk.INPMAN = FK01.gstrInpMan
                     ' The label shows the counter with the suffix "回", for example "3回", which
                     ' becomes 3. A label without digits makes CInt throw.
                     typToksk.CNTER = CInt(Replace(lblCnter.Text, "回", ""))   'カウンタ
                     '操作ログ書込
                     Select Case typToksk.KousinSiji
                         Case defKousin.Add
-                            AppGlobals.FK01_WriteOpeLog("追加", "得意先コード: " & typToksk.CD)
+                            FK01.FK01_WriteOpeLog("追加", "得意先コード: " & typToksk.CD)
                         Case defKousin.Upd
-                            AppGlobals.FK01_WriteOpeLog("修正", "得意先コード: " & typToksk.CD)
+                            FK01.FK01_WriteOpeLog("修正", "得意先コード: " & typToksk.CD)
                     End Select
                     ' The single detail record goes through the same transactional write as the
                     ' grid rows.

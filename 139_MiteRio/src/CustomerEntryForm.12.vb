@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "得意先登録"
 
@@ -19,7 +19,7 @@ Partial Public Class CustomerEntryForm
             '<< 共通項目 >>
             '// ----- 処理モード -----
             lblMode.Text = "新規"
-            lblMode.BackColor = AppGlobals.gcolorModeNew
+            lblMode.BackColor = FK01.gcolorModeNew
             ' The mode label is set to "新規" with the new-mode colour but stays hidden until code
             ' elsewhere shows it.
             lblMode.Visible = False
@@ -44,10 +44,10 @@ Partial Public Class CustomerEntryForm
             '// ----- 使用区分 -----
             UsageTypeCombo.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listSiyoKbn, 1)
             '// ----- 事業CD -----
-            If AppGlobals.gunyKNSK_INIT_JIGYOU = SettlementDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 ' The login business is preselected only when the system setting says so.
                 ' Otherwise BusinessCombo keeps the value InitContainer gave it.
-                ComboBoxHelper.FK04_GetComboSelectIndex(BusinessCombo, AppGlobals.gstrInpJigyou, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(BusinessCombo, FK01.gstrInpJigyou, True, 0, 0)
             End If
             '// ----- 得意先分類・名称 -----
             SpecialBannerNameLabel1.Text = ""
@@ -66,7 +66,7 @@ Partial Public Class CustomerEntryForm
             SequenceNameLabel.Text = ""
             '// ----- 入金グループ区分 -----
             cboNyukinGrpKbn.Items.Clear()
-            Call ComboBoxHelper.FK04_SetCombo_NyukinGrp(True, strMsg, cboNyukinGrpKbn)
+            Call FK04.FK04_SetCombo_NyukinGrp(True, strMsg, cboNyukinGrpKbn)
             cboNyukinGrpKbn.Text = ""
             ' The text is cleared and then -1 is set, so no payment group is selected after the
             ' list is refilled.
@@ -78,14 +78,14 @@ Partial Public Class CustomerEntryForm
             ' monthly-closing controls are set up even if radSimeTuki was already checked.
             radSimeTuki_CheckedChanged(radSimeTuki, Nothing)
             '// ----- 消費税処理区分 &消費税端数処理区分, 金額端数処理区分 -----
-            Select Case AppGlobals.gunyZEI_KEISAN
-                Case SettlementDefinitions.genmZeiKeisan.DenpyoUti
+            Select Case FK01.gunyZEI_KEISAN
+                Case FKDef.genmZeiKeisan.DenpyoUti
                     cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 2)
-                Case SettlementDefinitions.genmZeiKeisan.DenpyoSoto
+                Case FKDef.genmZeiKeisan.DenpyoSoto
                     cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 1)
-                Case SettlementDefinitions.genmZeiKeisan.DenMeisaiSoto
+                Case FKDef.genmZeiKeisan.DenMeisaiSoto
                     cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 3)
-                Case SettlementDefinitions.genmZeiKeisan.Nasi
+                Case FKDef.genmZeiKeisan.Nasi
                     cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 9)
                 Case Else
                     cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 0)
@@ -108,17 +108,17 @@ Partial Public Class CustomerEntryForm
             radJidoKozaSyu_Futu.Checked = True
             ' These options only hide controls. Nothing here shows them again, so a value of 0
             ' keeps them hidden for the rest of the form's life.
-            If AppGlobals.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
+            If FK01.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
                 lblTitle_IraininNm.Visible = False
                 txtIraininNm.Visible = False
                 pnlFurikae.Visible = False
             End If
             '// ----- 最終更新　&　CNT -----
             MaintenanceDateLabel.Text = "" : lblInpman.Text = "" : lblCnter.Text = "0回"
-            If AppGlobals.gunyKAIKEI_SOFT = 0 Then
+            If FK01.gunyKAIKEI_SOFT = 0 Then
                 DetailAccountingPanel.Visible = False
             End If
-            If AppGlobals.gunyGAIKOKU_RIYO = 0 Then
+            If FK01.gunyGAIKOKU_RIYO = 0 Then
                 lblGaikoku_Title.Visible = False
                 ForeignPanel.Visible = False
                 lblTukaCd_Title.Visible = False
@@ -138,9 +138,9 @@ Partial Public Class CustomerEntryForm
 
             ' These run after the tax Select Case above, so the defaults from
             ' Toksk.Initialize(True) decide what cboTaxProcFl finally shows.
-            ComboBoxHelper.FK04_GetComboSelectIndex(cboTaxProcFl, Toksk.TAX_PROC_FL, True, 0, 0)
-            ComboBoxHelper.FK04_GetComboSelectIndex(TaxRoundingFlagCombo, Toksk.TAX_HSU_FL, True, 0, 0)
-            ComboBoxHelper.FK04_GetComboSelectIndex(AmountRoundingFlagCombo, Toksk.KNG_HSU_FL, True, 0, 0)
+            FK04.FK04_GetComboSelectIndex(cboTaxProcFl, Toksk.TAX_PROC_FL, True, 0, 0)
+            FK04.FK04_GetComboSelectIndex(TaxRoundingFlagCombo, Toksk.TAX_HSU_FL, True, 0, 0)
+            FK04.FK04_GetComboSelectIndex(AmountRoundingFlagCombo, Toksk.KNG_HSU_FL, True, 0, 0)
 
             InitKobetuModified()
 

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private Sub txtCd_Validated(sender As Object, e As EventArgs) Handles txtCd.Validated
 
@@ -97,7 +97,7 @@ Partial Public Class CustomerEntryForm
                 ' this exact string. From this point on, the radio changes made while loading
                 ' already switch the mode to KobetuEditChanged.
                 lblMode.Text = "修正"
-                lblMode.BackColor = AppGlobals.gcolorModeEdt
+                lblMode.BackColor = FK01.gcolorModeEdt
                 lblMode.Visible = True
                 Dim curToksk = m_clsToksk.myData
 
@@ -567,7 +567,7 @@ Partial Public Class CustomerEntryForm
             ' Only -255 counts as failure. Any other value returned by KousinToksk, negative
             ' included, redisplays the list or single-record panel.
             If CInt(e.Result) = -255 Then
-                Call AppGlobals.FK01_FncToTopGamenEx(Me.Handle, strMSG)
+                Call FK01.FK01_FncToTopGamenEx(Me.Handle, strMSG)
             Else
                 If m_curTaisyo = enmTaisyo.Itiran Then
                     Call ShowItiranPanel()

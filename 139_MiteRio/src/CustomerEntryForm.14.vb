@@ -1,5 +1,5 @@
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "コンボリストの作成"
     ''' --------------------------------------------------------------------------------

@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Private Function ReadOyaIzonKoumoku(PI_OyaCd As String, PI_SpdRowNo As Integer, ByRef PO_ErrMsg As String) As Integer
 
@@ -20,7 +20,7 @@ Partial Public Class CustomerEntryForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            Dim MstToksk As New CLS_M32_Toksk(AppGlobals.gcnnMain)
+            Dim MstToksk As New CLS_M32_Toksk(FK01.gcnnMain)
             ' When GetOneToksk returns True, the function leaves at once. Nothing has been copied
             ' at that point, and the result is still -255.
             If MstToksk.GetOneToksk(PI_OyaCd, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All) Then Exit Try
@@ -32,7 +32,7 @@ Partial Public Class CustomerEntryForm
                 With MstToksk.OyaData
 
                     '入金関連
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboNyukinGrpKbn, .NYUKIN_GRP_KBN, True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboNyukinGrpKbn, .NYUKIN_GRP_KBN, True, 0, 1)
 
                     '締め関連
                     If .SIME_TYPE = 0 Then
@@ -40,30 +40,30 @@ Partial Public Class CustomerEntryForm
                         ' Only that case copies the per-transaction collector, so
                         ' AllCollectorCodeBox otherwise keeps its previous contents.
                         radSimeTuki.Checked = True
-                    ElseIf .SIME_TYPE = SettlementDefinitions.genmSimeType.Syu Then
+                    ElseIf .SIME_TYPE = FKDef.genmSimeType.Syu Then
                         radSimeSyu.Checked = True
                     Else
                         radSimeTudo.Checked = True
                         AllCollectorCodeBox.Text = .KAISYU_CD_TUDO
                         AllCollectorCodeBox.m_Rm = .KAISYU_NM_TUDO
                     End If
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboSimeYmd1, CStr(.SIME_YMD1), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboSimeYmd1, CStr(.SIME_YMD1), True, 0, 1)
                     txtKaisyuCd1.Text = .KAISYU_CD1
                     txtKaisyuCd1.m_Rm = .KAISYU_NM1
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboSimeYmd2, CStr(.SIME_YMD2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboSimeYmd2, CStr(.SIME_YMD2), True, 0, 1)
                     txtKaisyuCd2.Text = .KAISYU_CD2
                     txtKaisyuCd2.m_Rm = .KAISYU_NM2
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboSimeYmd3, CStr(.SIME_YMD3), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboSimeYmd3, CStr(.SIME_YMD3), True, 0, 1)
                     txtKaisyuCd3.Text = .KAISYU_CD3
                     txtKaisyuCd3.m_Rm = .KAISYU_NM3
                     ' CHUKET_MD holds the month in its first two characters and the day in its
                     ' last two. For example, "0325" selects month "03" and day "25".
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboChuketM, Microsoft.VisualBasic.Left(.CHUKET_MD, 2), True, 0, 1)
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboChuketD, Microsoft.VisualBasic.Right(.CHUKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboChuketM, Microsoft.VisualBasic.Left(.CHUKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboChuketD, Microsoft.VisualBasic.Right(.CHUKET_MD, 2), True, 0, 1)
                     txtChuketKaisyuCd.Text = .CHUKET_KAISYU_CD
                     txtChuketKaisyuCd.m_Rm = .CHUKET_KAISYU_NM
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboHonketM, Microsoft.VisualBasic.Left(.HONKET_MD, 2), True, 0, 1)
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboHonketD, Microsoft.VisualBasic.Right(.HONKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboHonketM, Microsoft.VisualBasic.Left(.HONKET_MD, 2), True, 0, 1)
+                    FK04.FK04_GetComboSelectIndex(cboHonketD, Microsoft.VisualBasic.Right(.HONKET_MD, 2), True, 0, 1)
                     txtHonketKaisyuCd.Text = .HONKET_KAISYU_CD
                     txtHonketKaisyuCd.m_Rm = .HONKET_KAISYU_NM
 
@@ -72,7 +72,7 @@ Partial Public Class CustomerEntryForm
                     ' The stored flag is used directly as the item index, so the combo item order
                     ' must match the stored values.
                     ClaimPrintFlagCombo.SelectedIndex = .SEK_PRN_FL
-                    ComboBoxHelper.FK04_GetComboSelectIndex(cboTesuuryoFl, CStr(.TESUURYO_FL), True, 0, 0)
+                    FK04.FK04_GetComboSelectIndex(cboTesuuryoFl, CStr(.TESUURYO_FL), True, 0, 0)
                     txtTegataSite.Value = .TEGATA_SITE
                     AccountCodeBox.Text = .KOZA_CD
                     AccountCodeBox.CdCheck()
@@ -85,7 +85,7 @@ Partial Public Class CustomerEntryForm
                     txtJidoBankNm.Text = .JIDO_BANK_NM.Trim
                     txtJidoSitenCd.Text = .JIDO_SITEN_CD.Trim
                     txtJidoSitenNm.Text = .JIDO_SITEN_NM.Trim
-                    radJidoKozaSyu_Futu.Checked = (.JIDO_KOZA_SYU = SettlementDefinitions.genmKozaSyu.Futu)
+                    radJidoKozaSyu_Futu.Checked = (.JIDO_KOZA_SYU = FKDef.genmKozaSyu.Futu)
                     txtJidoKozaNo.Text = .JIDO_KOZA_NO.Trim
                     txtJidoMeigi.Text = .JIDO_MEIGI.Trim
                 End With
@@ -215,7 +215,7 @@ Partial Public Class CustomerEntryForm
             radSimeTuki.Enabled = False
             radSimeSyu.Enabled = False
             radSimeTudo.Enabled = False
-            pnlSime.BackColor = ControlDefinitions.lockedBackColor
+            pnlSime.BackColor = CtlDef.lockedBackColor
             ' For a child these values are cleared here and then made read-only below.
             txtYsn_t_day.Text = ""
             txtYsn_t_gak.Value = 0
@@ -292,10 +292,10 @@ Partial Public Class CustomerEntryForm
         AutoDebitRequiredCheck.Enabled = Not lockedFlg
         ' The check box and radios are locked through Enabled, so their background color is
         ' changed to show the locked state.
-        If lockedFlg Then AutoDebitRequiredCheck.BackColor = ControlDefinitions.lockedBackColor Else AutoDebitRequiredCheck.BackColor = Color.Transparent
+        If lockedFlg Then AutoDebitRequiredCheck.BackColor = CtlDef.lockedBackColor Else AutoDebitRequiredCheck.BackColor = Color.Transparent
         radJidoHikiKozaFl_KozaCd.Enabled = Not lockedFlg
         radJidoHikiKozaFl_Toksk.Enabled = Not lockedFlg
-        If lockedFlg Then AutoDebitAccountPanel.BackColor = ControlDefinitions.lockedBackColor Else AutoDebitAccountPanel.BackColor = Color.Transparent
+        If lockedFlg Then AutoDebitAccountPanel.BackColor = CtlDef.lockedBackColor Else AutoDebitAccountPanel.BackColor = Color.Transparent
         txtJidoBankCd.ReadOnly = lockedFlg
         txtJidoBankCd.TabStop = lockedInvertFlg
         txtJidoBankCd.ReadOnly = lockedFlg
@@ -308,7 +308,7 @@ Partial Public Class CustomerEntryForm
         txtJidoSitenNm.TabStop = lockedInvertFlg
         radJidoKozaSyu_Toza.Enabled = Not lockedFlg
         radJidoKozaSyu_Futu.Enabled = Not lockedFlg
-        If lockedFlg Then AutoDebitAccountTypePanel.BackColor = ControlDefinitions.lockedBackColor Else AutoDebitAccountTypePanel.BackColor = Color.Transparent
+        If lockedFlg Then AutoDebitAccountTypePanel.BackColor = CtlDef.lockedBackColor Else AutoDebitAccountTypePanel.BackColor = Color.Transparent
         txtJidoKozaNo.ReadOnly = lockedFlg
         txtJidoKozaNo.TabStop = lockedInvertFlg
         txtJidoMeigi.ReadOnly = lockedFlg

@@ -4,7 +4,7 @@ Imports GrapeCity.Win.CalendarControl
 Imports GrapeCity.Win.Validation
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' New hjoCheck() leaves hjoCd as Nothing and rowIdx as 0, not "" and -1, so call Initialize

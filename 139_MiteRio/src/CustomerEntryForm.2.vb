@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' スプレッドのマウス状態
@@ -33,21 +33,21 @@ Partial Public Class CustomerEntryForm
             Me.pnl1.Visible = False
             Me._detailPanel.Visible = False
 
-            MDL_M32_Main.m_kengenHyj = AppGlobals.FK01_Kengen_CanSyokai(-1)
-            MDL_M32_Main.m_kengenAdd = AppGlobals.FK01_Kengen_CanAdd(-1)
-            MDL_M32_Main.m_kengenEdt = AppGlobals.FK01_Kengen_CanEdit(-1)
-            MDL_M32_Main.m_kengenDel = AppGlobals.FK01_Kengen_CanDelete(-1)
+            MDL_M32_Main.m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
+            MDL_M32_Main.m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1)
+            MDL_M32_Main.m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1)
+            MDL_M32_Main.m_kengenDel = FK01.FK01_Kengen_CanDelete(-1)
 
             MDL_M32_Main.m_canUseYayoi = False
             MDL_M32_Main.m_canUseBugyo_i = False
             MDL_M32_Main.m_canUseDaijin = False
             ' At most one flag is set. For any other accounting software none is, and all three
             ' sets of software-specific fields are hidden below.
-            If AppGlobals.gunyKAIKEI_SOFT = SettlementDefinitions.genmKaikeiSoft.Yayoi Then
+            If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi Then
                 MDL_M32_Main.m_canUseYayoi = True
-            ElseIf AppGlobals.gunyKAIKEI_SOFT = SettlementDefinitions.genmKaikeiSoft.Bugyo_i Then
+            ElseIf FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i Then
                 MDL_M32_Main.m_canUseBugyo_i = True
-            ElseIf AppGlobals.gunyKAIKEI_SOFT = SettlementDefinitions.genmKaikeiSoft.Daijin Then
+            ElseIf FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin Then
                 MDL_M32_Main.m_canUseDaijin = True
             End If
 
@@ -70,9 +70,9 @@ Partial Public Class CustomerEntryForm
                 Return
             End If
 
-            MDL_M32_Main.m_clsToksk = New CLS_M32_Toksk(AppGlobals.gcnnMain)
-            MDL_M32_Main.m_clsTokskBnr = New CLS_M31_TokskBnr(AppGlobals.gcnnMain)
-            MDL_M32_Main.m_clsKaisyu = New CollectionRepository(AppGlobals.gcnnMain)
+            MDL_M32_Main.m_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)
+            MDL_M32_Main.m_clsTokskBnr = New CLS_M31_TokskBnr(FK01.gcnnMain)
+            MDL_M32_Main.m_clsKaisyu = New CollectionRepository(FK01.gcnnMain)
 
             m_tokskData = New List(Of CLS_M32_Toksk.gtypToksk)
 
@@ -130,9 +130,9 @@ Partial Public Class CustomerEntryForm
             Me.AccountingRemarkBox.Format = "Ｍ"
             Me.txtItiranYayoiHjo.Format = "Ｍ"
 
-            ComboBoxHelper.FK04_SetCombo_Jigyou(True, strMSG, Me.cboItiranJigyou)
-            ComboBoxHelper.FK04_SetCombo_Jigyou(False, strMSG, Me.BusinessCombo)
-            ComboBoxHelper.FK04_SetCombo_Keisyo(True, strMSG, Me.cboItiranKeisyoNm, Me.cboKeisyoNm)
+            FK04.FK04_SetCombo_Jigyou(True, strMSG, Me.cboItiranJigyou)
+            FK04.FK04_SetCombo_Jigyou(False, strMSG, Me.BusinessCombo)
+            FK04.FK04_SetCombo_Keisyo(True, strMSG, Me.cboItiranKeisyoNm, Me.cboKeisyoNm)
 
             SetComboItem(MDL_M32_Main.m_listTokskSyubetu, Me.cboTokskSyubetu)
             SetComboItem(MDL_M32_Main.m_listTaxProcFl, Me.cboTaxProcFl)
@@ -183,15 +183,15 @@ Partial Public Class CustomerEntryForm
             Me.txtFindTikuCd.Text = ""
             ' The text and index are reset after filling so no group starts selected.
             Me.cboFindNyukinGrpKbn.Items.Clear()
-            ComboBoxHelper.FK04_SetCombo_NyukinGrp(True, strMSG, Me.cboFindNyukinGrpKbn)
+            FK04.FK04_SetCombo_NyukinGrp(True, strMSG, Me.cboFindNyukinGrpKbn)
             Me.cboFindNyukinGrpKbn.Text = ""  'コンボボックス作成後にインデックスにてセット
             Me.cboFindNyukinGrpKbn.SelectedIndex = -1
 
-            Me.lblTokskKbn1.Text = AppGlobals.gstrTOKSK_KBN1
-            Me.lblTokskKbn2.Text = AppGlobals.gstrTOKSK_KBN2
-            Me.lblTokskKbn3.Text = AppGlobals.gstrTOKSK_KBN3
-            Me.lblTokskKbn4.Text = AppGlobals.gstrTOKSK_KBN4
-            Me.lblTokskKbn5.Text = AppGlobals.gstrTOKSK_KBN5
+            Me.lblTokskKbn1.Text = FK01.gstrTOKSK_KBN1
+            Me.lblTokskKbn2.Text = FK01.gstrTOKSK_KBN2
+            Me.lblTokskKbn3.Text = FK01.gstrTOKSK_KBN3
+            Me.lblTokskKbn4.Text = FK01.gstrTOKSK_KBN4
+            Me.lblTokskKbn5.Text = FK01.gstrTOKSK_KBN5
 
             ' Trim makes a blank or space-only setting fall back to the placeholder label.
             If Trim(Me.lblTokskKbn1.Text) = "" Then
@@ -213,7 +213,7 @@ Partial Public Class CustomerEntryForm
             Dim intKengen As Integer
 
             MDL_M32_Main.m_canUseUnsou = False
-            AppGlobals.FK01_GetKengen("M35", "9999", intKengen, strMSG)
+            FK01.FK01_GetKengen("M35", "9999", intKengen, strMSG)
             ' Any positive level counts as access, and zero or less hides the three related
             ' controls. intKengen is reused by both checks.
             If intKengen > 0 Then
@@ -225,7 +225,7 @@ Partial Public Class CustomerEntryForm
             End If
 
             MDL_M32_Main.m_canUseSoufu = False
-            AppGlobals.FK01_GetKengen("M36", "9999", intKengen, strMSG)
+            FK01.FK01_GetKengen("M36", "9999", intKengen, strMSG)
             If intKengen > 0 Then
                 MDL_M32_Main.m_canUseSoufu = True
             Else
@@ -235,10 +235,10 @@ Partial Public Class CustomerEntryForm
             End If
 
             '事業選択の初期表示
-            If AppGlobals.gunyKNSK_INIT_JIGYOU = SettlementDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 ' The list's business combo is preselected with the login business only under this
                 ' setting.
-                ComboBoxHelper.FK04_GetComboSelectIndex(Me.cboItiranJigyou, AppGlobals.gstrInpJigyou, True, 0, 0)
+                FK04.FK04_GetComboSelectIndex(Me.cboItiranJigyou, FK01.gstrInpJigyou, True, 0, 0)
             End If
 
             Me.txtSousaiSirskCd.m_SeqSansyoGamen = True
@@ -279,7 +279,7 @@ Partial Public Class CustomerEntryForm
             ' Standard items are added first so the loop below also wires them. Only top-level
             ' items and their direct children get the click handler. Call this once, because each
             ' call adds another その他 menu.
-            AppGlobals.FK01_SetTitleMenu(Me.titleMenu)
+            FK01.FK01_SetTitleMenu(Me.titleMenu)
 
             myItem = New ToolStripMenuItem
             myItem.Text = "その他(&O)"
@@ -334,7 +334,7 @@ Partial Public Class CustomerEntryForm
             ' text does nothing.
             If Not itemMenu.Tag Is Nothing Then
                 Me.Cursor = Cursors.WaitCursor
-                AppGlobals.FK01_OpenPg(CStr(itemMenu.Tag))
+                FK01.FK01_OpenPg(CStr(itemMenu.Tag))
                 System.Threading.Thread.Sleep(1000)
                 Me.Cursor = Cursors.Default
             Else
@@ -370,11 +370,11 @@ Partial Public Class CustomerEntryForm
 
             ' A negative result skips shortcut setup, layout restore and the initial view. Only
             ' strMSG decides whether a message appears.
-            If AppGlobals.FK01_UpdateActivePG(AppGlobals.gstrPgID, Me.Handle, strMSG) < 0 Then
+            If FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strMSG) < 0 Then
                 Exit Try
             End If
 
-            Call ControlDefinitions.SetShortcuts(Me, Me.GcShortcut1,
+            Call CtlDef.SetShortcuts(Me, Me.GcShortcut1,
                                           New String() {Me.txtItiranDaijinHjo.Name,
                                           Me.txtItiranBugyoTorisk.Name,
                                           Me.txtItiranCd.Name,
@@ -401,7 +401,7 @@ Partial Public Class CustomerEntryForm
                                           True)
 
             'サイズ位置復元
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", strSetting) = 0 And strSetting <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strSetting) = 0 And strSetting <> "" Then
                 ' The state is stored as the integer of FormWindowState. "2" (Maximized) restores
                 ' the state without applying the saved size. "1" (Minimized) is ignored, so the
                 ' form opens at its default size. Any other value restores width, height, top and
@@ -410,16 +410,16 @@ Partial Public Class CustomerEntryForm
                 If strSetting = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 ElseIf strSetting <> CStr(FormWindowState.Minimized) Then
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strSetting) = 0 And strSetting <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strSetting) = 0 And strSetting <> "" Then
                         Me.Width = CInt(strSetting)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strSetting) = 0 And strSetting <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strSetting) = 0 And strSetting <> "" Then
                         Me.Height = CInt(strSetting)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", strSetting) = 0 And strSetting <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strSetting) = 0 And strSetting <> "" Then
                         Me.Top = CInt(strSetting)
                     End If
-                    If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strSetting) = 0 And strSetting <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strSetting) = 0 And strSetting <> "" Then
                         Me.Left = CInt(strSetting)
                     End If
                 End If
@@ -428,13 +428,13 @@ Partial Public Class CustomerEntryForm
 
             ' Three or more parameters mean a customer code was passed as the third. The detail
             ' view opens on it, and a negative result stops loading.
-            If AppGlobals.gstrAddParam.Length > 2 Then '得意先コード渡しで起動された時
-                If Me.ShowKobetuPanel(AppGlobals.gstrAddParam(2)) < 0 Then
+            If FK01.gstrAddParam.Length > 2 Then '得意先コード渡しで起動された時
+                If Me.ShowKobetuPanel(FK01.gstrAddParam(2)) < 0 Then
                     Exit Try
                 End If
             Else
                 '初期表示前回一覧だったら一覧表示 設定が無い場合は個別
-                If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", strSetting) = 0 And strSetting <> "" Then
+                If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", strSetting) = 0 And strSetting <> "" Then
                     ' SyokiGamen holds the view integer written at close. Only the list value
                     ' opens the list; any other value, or none, opens an empty detail view.
                     If strSetting = CStr(enmTaisyo.Itiran) Then
@@ -490,15 +490,15 @@ Partial Public Class CustomerEntryForm
         ' Logging and saving run only when closing goes ahead. Values are stored as integers; for
         ' example, a maximized window writes WindowState "2", and Load then ignores the saved
         ' size.
-        AppGlobals.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CStr(CType(m_curTaisyo, Integer)))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CStr(CType(m_curTaisyo, Integer)))
 
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CType(Me.WindowState, Integer)))
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CType(Me.WindowState, Integer)))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
     End Sub
 
@@ -511,7 +511,7 @@ Partial Public Class CustomerEntryForm
     Private Sub FRM_M32_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         ' While a custom control's dropdown is open, keys are left to it.
-        If ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             Exit Sub
         End If
 

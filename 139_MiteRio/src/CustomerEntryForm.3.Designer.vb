@@ -1,33 +1,33 @@
 Partial Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
-    Friend WithEvents AmountRoundingFlagCombo As common.Ctl_GcColorCombo
-    Friend WithEvents cboTkaSyurui As common.Ctl_GcColorCombo
+    Friend WithEvents AmountRoundingFlagCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboTkaSyurui As MiteRio.Ctl_GcColorCombo
     Friend WithEvents Label34 As Label
     Friend WithEvents lblSoufu As Label
     Friend WithEvents Label38 As Label
     Friend WithEvents Label39 As Label
-    Friend WithEvents txtSoufuCd As common.Ctl_GcCdBox
+    Friend WithEvents txtSoufuCd As MiteRio.Ctl_GcCdBox
     Friend WithEvents lblSoufuRm As Label
     Friend WithEvents Label40 As Label
     Friend WithEvents Label41 As Label
     Friend WithEvents Label20 As Label
-    Friend WithEvents txtTkaKakeRate As common.Ctl_GcColorNum
+    Friend WithEvents txtTkaKakeRate As MiteRio.Ctl_GcColorNum
     Friend WithEvents lblUnsou As Label
-    Friend WithEvents txtTegataSite As common.Ctl_GcColorNum
+    Friend WithEvents txtTegataSite As MiteRio.Ctl_GcColorNum
     Friend WithEvents Label44 As Label
     Friend WithEvents AuxiliaryVoucherLabel As Label
-    Friend WithEvents AccountingRemarkBox As common.Ctl_GcColorText
-    Friend WithEvents DeliveryPrintFlagCombo As common.Ctl_GcColorCombo
+    Friend WithEvents AccountingRemarkBox As MiteRio.Ctl_GcColorText
+    Friend WithEvents DeliveryPrintFlagCombo As MiteRio.Ctl_GcColorCombo
     Friend WithEvents Label65 As Label
-    Friend WithEvents ClaimPrintFlagCombo As common.Ctl_GcColorCombo
+    Friend WithEvents ClaimPrintFlagCombo As MiteRio.Ctl_GcColorCombo
     Friend WithEvents Label66 As Label
     Friend WithEvents Label73 As Label
     Friend WithEvents Label71 As Label
-    Friend WithEvents cboTesuuryoFl As common.Ctl_GcColorCombo
-    Friend WithEvents cboSimeYmd3 As common.Ctl_GcColorCombo
-    Friend WithEvents cboSimeYmd2 As common.Ctl_GcColorCombo
-    Friend WithEvents cboSimeYmd1 As common.Ctl_GcColorCombo
+    Friend WithEvents cboTesuuryoFl As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboSimeYmd3 As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboSimeYmd2 As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents cboSimeYmd1 As MiteRio.Ctl_GcColorCombo
     Friend WithEvents Label45 As Label
     Friend WithEvents pnlSime As Panel
     Friend WithEvents Label49 As Label
@@ -38,16 +38,16 @@ Partial Class CustomerEntryForm
     Friend WithEvents Label21 As Label
     Friend WithEvents Label16 As Label
     Friend WithEvents Label29 As Label
-    Friend WithEvents txtUnsouCd As common.Ctl_GcCdBox
+    Friend WithEvents txtUnsouCd As MiteRio.Ctl_GcCdBox
     Friend WithEvents lblUnsouRm As Label
-    Friend WithEvents Ani_ProgressRev1 As common.Ani_ProgressRev
-    Friend WithEvents txtKeisyoNm As common.Ctl_GcColorText
-    Friend WithEvents cboItiranJigyou As common.Ctl_GcColorCombo
-    Friend WithEvents BusinessCombo As common.Ctl_GcColorCombo
-    Friend WithEvents AccountCodeBox As common.Ctl_GcCdBox
+    Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev
+    Friend WithEvents txtKeisyoNm As MiteRio.Ctl_GcColorText
+    Friend WithEvents cboItiranJigyou As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents BusinessCombo As MiteRio.Ctl_GcColorCombo
+    Friend WithEvents AccountCodeBox As MiteRio.Ctl_GcCdBox
     Friend WithEvents AccountNameLabel As Label
     Friend WithEvents Label33 As Label
-    Friend WithEvents radSimeTuki As common.Ctl_ColorRadio
-    Friend WithEvents radSimeSyu As common.Ctl_ColorRadio
-    Friend WithEvents radSimeTudo As common.Ctl_ColorRadio
+    Friend WithEvents radSimeTuki As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSimeSyu As MiteRio.Ctl_ColorRadio
+    Friend WithEvents radSimeTudo As MiteRio.Ctl_ColorRadio
 End Class

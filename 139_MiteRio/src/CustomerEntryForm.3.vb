@@ -1,5 +1,5 @@
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '****************************************************
     'SpreadシートのDefinitionを行う
@@ -88,7 +88,7 @@ Partial Public Class CustomerEntryForm
 
                 ' When gunyGAIKOKU_RIYO is 0, the domestic/overseas, currency, address 3 and
                 ' address 4 columns are hidden. Their labels and widths are still set above.
-                If AppGlobals.gunyGAIKOKU_RIYO = 0 Then
+                If FK01.gunyGAIKOKU_RIYO = 0 Then
                     .Columns(9).Visible = False
                     .Columns(10).Visible = False
                     .Columns(15).Visible = False
@@ -269,7 +269,7 @@ Partial Public Class CustomerEntryForm
                 .Columns(91).Width = 135
 
                 ' The overseas order document column follows the same flag.
-                If AppGlobals.gunyGAIKOKU_RIYO = 0 Then
+                If FK01.gunyGAIKOKU_RIYO = 0 Then
                     .Columns(91).Visible = False
                 End If
 
@@ -351,7 +351,7 @@ Partial Public Class CustomerEntryForm
 
                 ' When gunyFB_HIKI_NYUKIN_OPTION is 0, the transfer requester, FB transfer and
                 ' debit account columns are hidden. Columns 68 and 74 are hidden in every case.
-                If AppGlobals.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
+                If FK01.gunyFB_HIKI_NYUKIN_OPTION = 0 Then
                     .Columns(66).Visible = False
                     .Columns(67).Visible = False
                     .Columns(69).Visible = False

@@ -1,5 +1,5 @@
 Partial Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents radSearchKm As MiteRio.Ctl_ColorRadio
     Friend WithEvents radSearchCd As MiteRio.Ctl_ColorRadio

@@ -1,5 +1,5 @@
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Applies per-row lock rules to rows PI_FirstRow..PI_LastRow. Returns 0 on success, or -255
@@ -428,7 +428,7 @@ ExitProc:
             ' header of m_curRow. Every other column goes through SetLineBackColor for e.Row.
             If .ActiveColumnIndex = 67 Then
                 .Cells(spdMaster.ActiveSheet.ActiveRowIndex, m_chgCol).Value = "1"
-                .RowHeader.Rows(m_curRow).BackColor = AppGlobals.gcolorChangeRow
+                .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
 
             Else
                 SetLineBackColor(e.Row)

@@ -4,7 +4,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "一覧表編集関連（セル移動系以外）Private Sub/Function"
 
@@ -429,7 +429,7 @@ Partial Public Class CustomerEntryForm
                     ' written back goes through SqlFormatter.Com06_DayFmt.
                     If Replace(Trim(.Cells(m_curRow, m_curCol).Text), "/", "") <> Trim(m_curEditor.Text) Then
                         W_Change = True
-                        .Cells(m_curRow, m_curCol).Text = SqlFormatter.Com06_DayFmt(Trim(m_curEditor.Text))
+                        .Cells(m_curRow, m_curCol).Text = Com06.Com06_DayFmt(Trim(m_curEditor.Text))
                     End If
 
                 ElseIf TypeOf m_curEditor Is GrapeCity.Win.Editors.GcNumber Then

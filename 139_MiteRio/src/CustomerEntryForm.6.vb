@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     '定数定義 
 
@@ -114,14 +114,14 @@ Partial Public Class CustomerEntryForm
                 .Cells(intRow, C_COL_YSN_RNJ_GAK).Value = 0
 
                 '税処理区分 規定値：処理区分への規定値
-                Select Case AppGlobals.gunyZEI_KEISAN
-                    Case SettlementDefinitions.genmZeiKeisan.DenpyoUti
+                Select Case FK01.gunyZEI_KEISAN
+                    Case FKDef.genmZeiKeisan.DenpyoUti
                         strDefVal = CStr(2)
-                    Case SettlementDefinitions.genmZeiKeisan.DenpyoSoto
+                    Case FKDef.genmZeiKeisan.DenpyoSoto
                         strDefVal = CStr(1)
-                    Case SettlementDefinitions.genmZeiKeisan.DenMeisaiSoto
+                    Case FKDef.genmZeiKeisan.DenMeisaiSoto
                         strDefVal = CStr(3)
-                    Case SettlementDefinitions.genmZeiKeisan.Nasi
+                    Case FKDef.genmZeiKeisan.Nasi
                         strDefVal = CStr(9)
                     Case Else
                         strDefVal = CStr(0)
@@ -381,7 +381,7 @@ Partial Public Class CustomerEntryForm
                 lblSetumei.Text = "【単価種類】売上時に商品に登録されているどの単価を採用するか、リストから選択してください"
                 ' The note about foreign-currency prices is appended only when foreign currency
                 ' use is enabled system-wide.
-                If AppGlobals.gunyGAIKOKU_RIYO = SettlementDefinitions.genmKyokaKbn.Ari Then
+                If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                     lblSetumei.Text &= ControlChars.CrLf & "通貨が外貨の場合は通貨別単価マスタから単価を取得するため単価種類の設定は無視されます"
                 End If
 

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region " コントロールイベント　共通"
 
@@ -639,7 +639,7 @@ Partial Public Class CustomerEntryForm
             End If
 
             '初期選択位置
-            ComboBoxHelper.FK04_GetComboSelectIndex(CType(cboItiranCombo, Object), spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
+            FK04.FK04_GetComboSelectIndex(CType(cboItiranCombo, Object), spdMaster.ActiveSheet.Cells(PI_Row, PI_Col - 1).Text, True, 0, 0)
 
         Catch ex As Exception
             ' GetFrame(0) of a new StackTrace is this method itself, so the message names
@@ -725,7 +725,7 @@ Partial Public Class CustomerEntryForm
         Try
             ' While a drop-down is open, the keys belong to the list, so nothing is intercepted.
             ' Exit Try still runs the Finally block.
-            If ControlDefinitions.GetCustomControlIsDroppedDown(sender) Then
+            If CtlDef.GetCustomControlIsDroppedDown(sender) Then
                 Exit Try
             End If
 

@@ -1,5 +1,5 @@
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Starts an asynchronous reload of the customer list. Returns 0 once the worker is started,
@@ -20,7 +20,7 @@ Partial Public Class CustomerEntryForm
                 End If
             End If
 
-            AppGlobals.FK01_WriteOpeLog("一覧表示", "事業所コード: " & cboItiranJigyou.Text)
+            FK01.FK01_WriteOpeLog("一覧表示", "事業所コード: " & cboItiranJigyou.Text)
 
             HideEditor(True)
 
@@ -199,7 +199,7 @@ Partial Public Class CustomerEntryForm
                 SubChangeMode(MyMode.InitErr)
 
                 hWnd = Me.Handle
-                AppGlobals.FK01_FncToTopGamenEx(hWnd, errmsg)
+                FK01.FK01_FncToTopGamenEx(hWnd, errmsg)
 
                 Exit Try
             End If
@@ -307,9 +307,9 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.HonketKaisyuNm).Text = Me.m_tokskData(intRowIdx).HONKET_KAISYU_NM.Trim
                         .Cells(intRowIdx, enmCol.SimeTypeDisp).Text = CreateSimeTypeString(intRowIdx)
 
-                        .Cells(intRowIdx, enmCol.YsnTDay).Text = SqlFormatter.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_T_DAY))
+                        .Cells(intRowIdx, enmCol.YsnTDay).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_T_DAY))
                         .Cells(intRowIdx, enmCol.YsnTGak).Value = Me.m_tokskData(intRowIdx).YSN_T_GAK
-                        .Cells(intRowIdx, enmCol.YsnRDay).Text = SqlFormatter.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_R_DAY))
+                        .Cells(intRowIdx, enmCol.YsnRDay).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_R_DAY))
                         .Cells(intRowIdx, enmCol.YsnRGak).Value = Me.m_tokskData(intRowIdx).YSN_R_GAK
                         .Cells(intRowIdx, enmCol.TaxProcFl).Text = Me.m_tokskData(intRowIdx).TAX_PROC_FL
                         .Cells(intRowIdx, enmCol.TaxProcFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listTaxProcFl, Me.m_tokskData(intRowIdx).TAX_PROC_FL)
@@ -373,7 +373,7 @@ Partial Public Class CustomerEntryForm
 
             '入金グループの区分一覧
             cboItiranNyukinGrpKbn.Items.Clear()
-            ComboBoxHelper.FK04_SetCombo_NyukinGrp(True, errmsg, cboItiranNyukinGrpKbn)
+            FK04.FK04_SetCombo_NyukinGrp(True, errmsg, cboItiranNyukinGrpKbn)
 
 
             ' This runs whether or not any customers matched, and only after the lock above.

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 
     Protected Overrides Sub SubF6Syori()
@@ -143,7 +143,7 @@ Partial Public Class CustomerEntryForm
                     ' m_curRow may be negative or past the end, for example after the sheet was
                     ' cleared; then an empty code is passed.
                     If spdMaster.ActiveSheet.RowCount > m_curRow And m_curRow >= 0 Then
-                        AppGlobals.FK01_WriteOpeLog("個別表示", "得意先コード: " & SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, 2))
+                        FK01.FK01_WriteOpeLog("個別表示", "得意先コード: " & SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, 2))
                         curCd = SpdComm.GetCellValue_String(spdMaster.ActiveSheet, m_curRow, 2)
                     Else
                         curCd = ""
@@ -197,7 +197,7 @@ Partial Public Class CustomerEntryForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
-            AppGlobals.FK01_WriteOpeLog("削除", "得意先コード: " & txtCd.Text)
+            FK01.FK01_WriteOpeLog("削除", "得意先コード: " & txtCd.Text)
             ' On failure FncDelete fills strMsg. Exit Sub still runs Finally, which re-enables the
             ' form and shows that message.
             If m_clsToksk.FncDelete(txtCd.Text, True, strMsg) < 0 Then
@@ -278,7 +278,7 @@ Partial Public Class CustomerEntryForm
                     If SetSpdCellLock(newRowIDx, newRowIDx, strMsg) < 0 Then Exit Sub
                     If SpdAddRow() < 0 Then Exit Sub
 
-                    sv.RowHeader.Rows(newRowIDx).BackColor = AppGlobals.gcolorChangeRow
+                    sv.RowHeader.Rows(newRowIDx).BackColor = FK01.gcolorChangeRow
 
                     'アクティブ行を先頭行に
                     spdMaster.ActiveSheet.SetActiveCell(0, spdMaster.ActiveSheet.FrozenColumnCount)
@@ -312,7 +312,7 @@ Partial Public Class CustomerEntryForm
                     End If
 
                     lblMode.Text = "新規"
-                    lblMode.BackColor = AppGlobals.gcolorModeNew
+                    lblMode.BackColor = FK01.gcolorModeNew
                     ' The new code comes from the dialog. Other fields keep the shown customer's
                     ' values, so the screen becomes a copy under the new code, with the
                     ' maintenance fields reset as for an unsaved record.
@@ -363,7 +363,7 @@ Partial Public Class CustomerEntryForm
         Dim blnChange As Boolean
         Dim blnDel As Boolean
         Dim lst_new As New List(Of String)          '新規行に登録予定の得意先コード
-        Dim clsToksk As New CLS_M32_Toksk(AppGlobals.gcnnMain)   'コードチェック用インスタンス
+        Dim clsToksk As New CLS_M32_Toksk(FK01.gcnnMain)   'コードチェック用インスタンス
         Dim lst_hjo As New List(Of hjoCheck)
 
 
@@ -763,7 +763,7 @@ Partial Public Class CustomerEntryForm
 
                                     End If
 
-                                    If lstKai(0).KAISYU_SYU_FL_1 <> SettlementDefinitions.genmKaisyuSyuFl.Koufuri Then
+                                    If lstKai(0).KAISYU_SYU_FL_1 <> FKDef.genmKaisyuSyuFl.Koufuri Then
                                         strErrMsg = "口座振替をする得意先の場合、回収種別が「口振」の回収方法コードを指定してください"
                                         intErrRow = intIdxRow
                                         intErrCol = 33

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents pnlItiran As System.Windows.Forms.Panel
     Friend WithEvents _detailPanel As System.Windows.Forms.Panel

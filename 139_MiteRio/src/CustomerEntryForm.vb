@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class CustomerEntryForm
-    Inherits BaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
     ''' <summary>

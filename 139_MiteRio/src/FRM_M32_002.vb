@@ -50,11 +50,11 @@ Public Class FRM_M32_002
         Dim WkBuf As String = ""
         Try
             'ショートカット登録
-            ControlDefinitions.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             ' The template name is built from the program ID and name. For example, ID "A1" and
             ' name "B" give FkHb_ListFmtA1_B.xlsx, looked up in gstrXlsDirNm.
-            m_ExcelTemplateNm = "FkHb_ListFmt" & AppGlobals.gstrPgID & "_" & AppGlobals.gstrPgNm & ".xlsx"
+            m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
             'エクセルがインストールされていない場合はエクセルタブを表示しない
             m_ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
             ' When no Excel ProgID is registered, the design tab is removed and Excel output is
@@ -73,7 +73,7 @@ Public Class FRM_M32_002
             chkSiyoKbn.Checked = True
 
             'シート名
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SheetName", WkBuf) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SheetName", WkBuf) = 0 Then
                 ' A return of 0 from Com05_IniGet is taken as a successful read. The sheet name is
                 ' used as read, with no further check.
                 m_DesignSheetNm = WkBuf
@@ -85,7 +85,7 @@ Public Class FRM_M32_002
             ' Shift_JIS is checked before the panel may be hidden, so it applies whenever the
             ' choice is not shown.
             radShift_JIS.Checked = True
-            If AppGlobals.gunyGAIKOKU_RIYO = SettlementDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                 lblMojiCode_Title.Visible = True
                 pnlMojiCode.Visible = True
             Else
@@ -94,7 +94,7 @@ Public Class FRM_M32_002
             End If
 
             'データ出力開始行
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "StartRow", WkBuf) = 0 And IsNumeric(WkBuf) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "StartRow", WkBuf) = 0 And IsNumeric(WkBuf) Then
                 ' IsNumeric accepts values that CInt rounds or cannot hold. "6.5" becomes 6 by
                 ' banker's rounding. A value beyond Integer range throws, and the Catch shows the
                 ' error, so the settings below are not loaded.
@@ -106,7 +106,7 @@ Public Class FRM_M32_002
             txtDesignStartRow.Value = m_DesignStartRow
 
             '１データ行数
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "ItemRow", WkBuf) = 0 And IsNumeric(WkBuf) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "ItemRow", WkBuf) = 0 And IsNumeric(WkBuf) Then
                 m_DesignItemRow = CInt(WkBuf)
             Else
                 m_DesignItemRow = C_XLS_ROW_ITEM
@@ -114,7 +114,7 @@ Public Class FRM_M32_002
             txtDesignItemRow.Value = m_DesignItemRow
 
             '１ページ行数
-            If IniFileHelper.Com05_IniGet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "PageRow", WkBuf) = 0 And IsNumeric(WkBuf) Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "PageRow", WkBuf) = 0 And IsNumeric(WkBuf) Then
                 m_DesignPageRow = CInt(WkBuf)
             Else
                 m_DesignPageRow = C_XLS_ROW_PAGE
@@ -158,12 +158,12 @@ Public Class FRM_M32_002
     Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
         ' The log entry is written before output starts, so it appears even when no rows are found
         ' or the run fails. The same holds for the Excel and text entries.
-        AppGlobals.FK01_WriteOpeLog("プレビュー", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
+        FK01.FK01_WriteOpeLog("プレビュー", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
         ReportPrint(True)
     End Sub
 
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
-        AppGlobals.FK01_WriteOpeLog("印刷", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
+        FK01.FK01_WriteOpeLog("印刷", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
         ReportPrint(False)
     End Sub
 
@@ -189,10 +189,10 @@ Public Class FRM_M32_002
 
         Try
             'デザインファイルチェック
-            If IniFileHelper.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
                 ' Exit Sub inside Try still runs Finally, which shows WkMsg. Every early exit
                 ' below relies on this.
-                WkMsg = "デザインファイルがありません" & vbCrLf & "(" & AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
+                WkMsg = "デザインファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Sub
             End If
 
@@ -234,7 +234,7 @@ Public Class FRM_M32_002
                 m_frmSyori.SetBarValue(WkList_Toksk.Count, 0, 0)
 
                 'レポートファイルを指定
-                .FileName = AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm
+                .FileName = FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm
 
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Speed, "得意先登録")
                 .Report.File()                        'シートをコピーする
@@ -314,7 +314,7 @@ Public Class FRM_M32_002
                         ' SIME_TYPE 0 prints 月締 and genmSimeType.Syu prints 週締. Any other value
                         ' prints as 都度請求.
                         .Cell("**締切形式", 0, InsRow).Value = "月締"
-                    ElseIf WkList_Toksk(r).SIME_TYPE = SettlementDefinitions.genmSimeType.Syu Then
+                    ElseIf WkList_Toksk(r).SIME_TYPE = FKDef.genmSimeType.Syu Then
                         .Cell("**締切形式", 0, InsRow).Value = "週締"
                     Else
                         .Cell("**締切形式", 0, InsRow).Value = "都度請求"
@@ -410,7 +410,7 @@ Public Class FRM_M32_002
                     .Cell("**備考", 0, InsRow).Value = WkList_Toksk(r).BIKOU
                     .Cell("**備考2", 0, InsRow).Value = WkList_Toksk(r).BIKOU2
                     .Cell("**備考3", 0, InsRow).Value = WkList_Toksk(r).BIKOU3
-                    If WkList_Toksk(r).SIYO_KBN = SettlementDefinitions.genmSiyoKbn.SiyoOn Then
+                    If WkList_Toksk(r).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn Then
                         .Cell("**使用区分", 0, InsRow).Value = "使用する"
                     Else
                         .Cell("**使用区分", 0, InsRow).Value = "使用しない"
@@ -437,7 +437,7 @@ Public Class FRM_M32_002
                 .Report.End()
 
                 'プレビューファイル編集
-                Dim wPreview As New FRM_COM01_Preview("得意先登録", AppGlobals.gstrMyTmpDirNm & "\得意先登録", "")
+                Dim wPreview As New FRM_COM01_Preview("得意先登録", FK01.gstrMyTmpDirNm & "\得意先登録", "")
                 ' The name given to GetDocument must match the one passed to Report.Start. It is
                 ' read only after Page.End and Report.End have run.
                 wPreview.SetDocument(XlsxReport1.GetDocument("得意先登録"))
@@ -538,7 +538,7 @@ Public Class FRM_M32_002
     Private Sub btnDesignXls_Click(sender As Object, e As EventArgs) Handles btnDesignXls.Click
         ' This opens the same template path that ReportPrint checks, using the file's associated
         ' application.
-        Process.Start(AppGlobals.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        Process.Start(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
     End Sub
 
     '出荷時に戻す
@@ -562,10 +562,10 @@ Public Class FRM_M32_002
 
         ' These key names must match the ones Load reads. The new values take effect at once in
         ' this dialog and on the next load.
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "SheetName", m_DesignSheetNm)
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "StartRow", CStr(m_DesignStartRow))
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "ItemRow", CStr(m_DesignItemRow))
-        IniFileHelper.Com05_IniSet(AppGlobals.gstrMyPgIniFullPath, Me.Name, "PageRow", CStr(m_DesignPageRow))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SheetName", m_DesignSheetNm)
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "StartRow", CStr(m_DesignStartRow))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ItemRow", CStr(m_DesignItemRow))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "PageRow", CStr(m_DesignPageRow))
     End Sub
 
 #Region "エクセル出力(得意先登録)"
@@ -590,10 +590,10 @@ Public Class FRM_M32_002
             '④出力ファイル選択エリア有り
 
             'マスタ出力用テンプレートファイルのチェック-------------------------------------------------------------
-            If IniFileHelper.Com05_CheckFileExist(AppGlobals.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
                 ' The path in this message repeats C_LST_FMT_FILENM and must be kept in step with
                 ' it. The check runs for text output as well.
-                WkMsg = "テンプレートファイルがありません" & vbCrLf & "(" & AppGlobals.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
+                WkMsg = "テンプレートファイルがありません" & vbCrLf & "(" & FK01.gstrXlsDirNm & "\FkHb_ListFmtMst.xlsm)"
                 Exit Sub
             End If
 
@@ -630,7 +630,7 @@ Public Class FRM_M32_002
             End Try
 
             If (CType(sender, Control)).Name = "btnExcel" Then
-                AppGlobals.FK01_WriteOpeLog("エクセル", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
+                FK01.FK01_WriteOpeLog("エクセル", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
                 ' WkMsg is passed by reference, so the export's error or cancel text is what
                 ' Finally shows.
                 iPosi = MakeExcel_Direct(obj_FRM_FK09_001.m_SelCol, obj_FRM_FK09_001.m_FileName, WkMsg)
@@ -639,7 +639,7 @@ Public Class FRM_M32_002
                 End If
             Else
                 'テキストファイル生成----
-                AppGlobals.FK01_WriteOpeLog("テキスト", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
+                FK01.FK01_WriteOpeLog("テキスト", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
                 iPosi = MakeTxt(obj_FRM_FK09_001.m_SelCol, obj_FRM_FK09_001.m_FileName, obj_FRM_FK09_001.m_ColTitle, obj_FRM_FK09_001.m_Kugiri, obj_FRM_FK09_001.m_Kakomi, WkMsg)
                 If iPosi < 0 Then
                     Exit Sub
@@ -761,7 +761,7 @@ Public Class FRM_M32_002
 
             ' Addresses 3 and 4 are offered only when the overseas option is on. The same flag
             ' shows the encoding choice on the first tab.
-            If AppGlobals.gunyGAIKOKU_RIYO = SettlementDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                 '住所３
                 T.Initialize()
                 T.JpnColNm = "住所３"
@@ -995,7 +995,7 @@ Public Class FRM_M32_002
             T.checked = CType(False, Boolean)
             .Add(T)
 
-            If AppGlobals.gunyGAIKOKU_RIYO = SettlementDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                 '国内/海外区分
                 T.Initialize()
                 T.JpnColNm = "国内/海外区分"
@@ -1296,7 +1296,7 @@ Public Class FRM_M32_002
             T.checked = CType(False, Boolean)
             .Add(T)
 
-            If AppGlobals.gunyGAIKOKU_RIYO = SettlementDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                 '海外文書(受注)
                 T.Initialize()
                 T.JpnColNm = "海外文書(受注)"
@@ -1394,7 +1394,7 @@ Public Class FRM_M32_002
             T.checked = CType(False, Boolean)
             .Add(T)
 
-            If AppGlobals.gunyFB_HIKI_NYUKIN_OPTION = SettlementDefinitions.genmSiyoKbn.SiyoOn Then
+            If FK01.gunyFB_HIKI_NYUKIN_OPTION = FKDef.genmSiyoKbn.SiyoOn Then
                 '振込依頼人名
                 T.Initialize()
                 T.JpnColNm = "振込依頼人名"
@@ -1479,7 +1479,7 @@ Public Class FRM_M32_002
             End If
 
 
-            If AppGlobals.gunyGAIKOKU_RIYO = SettlementDefinitions.genmKyokaKbn.Ari Then
+            If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                 '通貨コード
                 T.Initialize()
                 T.JpnColNm = "通貨コード"

@@ -3,7 +3,7 @@
 ''' only when OK passes every check.
 ''' </summary>
 Public Class FRM_M32_003
-    Public m_SIME_TYPE As SettlementDefinitions.genmSimeType
+    Public m_SIME_TYPE As FKDef.genmSimeType
     Public m_KAISYU_CD_TUDO As String '都度請求時の回収方法コード
     Public m_KAISYU_NM_TUDO As String '都度請求時の回収方法名
 
@@ -36,7 +36,7 @@ Public Class FRM_M32_003
     Private Sub FRM_M32_003_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'ショートカットの設定
-        ControlDefinitions.SetShortcuts(Me, Me.GcShortcut1, _
+        CtlDef.SetShortcuts(Me, Me.GcShortcut1, _
             New String() {"txtKaisyuCd1", "txtKaisyuCd2", "txtKaisyuCd3", _
                             "txtChuketKaisyuCd", "txtHonketKaisyuCd", _
                           "txtKaisyuCdTudo"}, True)
@@ -45,8 +45,8 @@ Public Class FRM_M32_003
         ' Any type other than Tuki or Syu is shown as per-transaction billing. Only that branch
         ' restores the per-transaction collection code.
         Select Case m_SIME_TYPE
-            Case SettlementDefinitions.genmSimeType.Tuki : radSimeTuki.Checked = True
-            Case SettlementDefinitions.genmSimeType.Syu : radSimeSyu.Checked = True
+            Case FKDef.genmSimeType.Tuki : radSimeTuki.Checked = True
+            Case FKDef.genmSimeType.Syu : radSimeSyu.Checked = True
             ' Setting Checked fires the CheckedChanged handler. That handler rebuilds the date
             ' lists and clears every code box, so the stored values below must be assigned after
             ' the radio button, never before.
@@ -491,11 +491,11 @@ Public Class FRM_M32_003
 
             'メンバ設定
             If Me.radSimeTuki.Checked = True Then
-                m_SIME_TYPE = SettlementDefinitions.genmSimeType.Tuki
+                m_SIME_TYPE = FKDef.genmSimeType.Tuki
             ElseIf Me.radSimeSyu.Checked = True Then
-                m_SIME_TYPE = SettlementDefinitions.genmSimeType.Syu
+                m_SIME_TYPE = FKDef.genmSimeType.Syu
             Else
-                m_SIME_TYPE = SettlementDefinitions.genmSimeType.Tudo
+                m_SIME_TYPE = FKDef.genmSimeType.Tudo
             End If
             m_KAISYU_CD_TUDO = Me.txtKaisyuCdTudo.Text
             m_KAISYU_NM_TUDO = Me.txtKaisyuCdTudo.m_Rm

@@ -13,7 +13,7 @@ Public Class MasterDefaultsForm
     ''' <summary>運用区分定義構造体リスト</summary>
     Private m_UnyoDefLst As List(Of UnyoDefinition)
 
-    Private m_Com01 As DatabaseAccess
+    Private m_Com01 As Com01
 
     Public Sub New()
 
@@ -23,7 +23,7 @@ Public Class MasterDefaultsForm
         Dim strMsg As String = ""
         Try
             '...<<<<<ショートカットキー
-            ControlDefinitions.SetShortcuts(Me, GcShortcut1, Nothing, True)
+            CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
             '...>>>>>ショートカットキー
 
             Me.txtKeisyoNm.MaxLength = 4
@@ -150,7 +150,7 @@ Public Class MasterDefaultsForm
         Dim ctl1 As Control = Nothing
         Dim strSQL As New System.Text.StringBuilder
 
-        Dim rvErr As DatabaseDefs.Com01Err
+        Dim rvErr As Com01Def.Com01Err
         Dim I As Integer
         Dim unyodef As New UnyoDefinition
 
@@ -195,9 +195,9 @@ Public Class MasterDefaultsForm
                 strSQL.AppendLine("UNYO_KEY = '" & Me.m_UnyoDefLst(I).UNYO_KEY & "' AND KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "'")
                 rvErr = gcnnMain.RunSql(strSQL.ToString, 0)
                 Select Case rvErr
-                    Case DatabaseDefs.Com01Err.OK
+                    Case Com01Def.Com01Err.OK
                         '更新OK
-                    Case DatabaseDefs.Com01Err.LockErr
+                    Case Com01Def.Com01Err.LockErr
                         strMsg = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                         Exit Try
                     Case Else
@@ -236,7 +236,7 @@ Public Class MasterDefaultsForm
     End Sub
 
     Private Sub MasterDefaultsForm_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If Not ControlDefinitions.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Not CtlDef.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             If Not Me.Enabled Then Exit Sub
         End If
     End Sub

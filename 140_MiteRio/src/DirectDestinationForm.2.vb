@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義 --------------------------------"
 

@@ -1,7 +1,7 @@
 Imports GrapeCity.Win.Editors
 
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "一覧用プロシージャ"
 

@@ -8,7 +8,7 @@ Imports System.ComponentModel
 Imports FarPoint.Win
 
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     '***************************************************************************
     '  Name         : DirectDestinationForm

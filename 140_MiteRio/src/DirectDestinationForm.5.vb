@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'ボタンF6押下時処理---------------------------------------------------------------------------------
     'Err   : -

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
 

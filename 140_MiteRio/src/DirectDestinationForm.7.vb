@@ -1,5 +1,5 @@
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "Enum"
     '処理モード

@@ -12,7 +12,7 @@ Imports GrapeCity.Win.ElementTypes
 Imports System.Runtime.InteropServices.WindowsRuntime
 
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "列挙体"
 

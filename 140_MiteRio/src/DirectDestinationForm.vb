@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class DirectDestinationForm
-    Inherits CommonBaseForm
+    Inherits FRM_COM01_001
 
     Private Const C_STYLENAME_DELCHK As String = "styDelChk"
     Private Const C_STYLENAME_TEXT As String = "styText"

@@ -106,7 +106,7 @@ Public Class FRM_M42_005
             sbSQL.AppendLine("WHERE UNYO_KEY LIKE '%M42Def%' " &
                                   "AND KAISYA_CD ='" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")
             ds = New DataSet
-            If FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, ds, "") <> Com01Def.Com01Err.Normal Then
+            If FK01.gcnnMain.ExecuteAdapter(sbSQL.ToString, ds, "") <> Com01Def.Com01Err.Ok Then
                 MsgTxt = "初期値のデータ取得に失敗しました。" & vbCrLf & "管理者にお問い合わせください"
                 Exit Try
             End If
@@ -214,7 +214,7 @@ Public Class FRM_M42_005
                     Case Com01Def.Com01Err.LockErr
                         MsgTxt = "他端末もしくは自端末で処理中のため、更新処理ができませんでした。"
                         Exit Try
-                    Case Com01Def.Com01Err.Normal
+                    Case Com01Def.Com01Err.Ok
                         ' 正常終了
                     Case Else
                         MsgTxt = "運用設定の更新に失敗しました"

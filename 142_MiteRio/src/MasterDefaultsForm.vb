@@ -228,7 +228,7 @@ Public Class MasterDefaultsForm
         Dim strSQL As System.Text.StringBuilder = New System.Text.StringBuilder  'SQL文
         Dim typ As Com01Def.Com01Err
         Dim upCnt As Integer
-        Dim typHachu As AppFramework.gtypUnyoInfo
+        Dim typHachu As FK01.gtypUnyoInfo
 
         Dim udef As UnyoSetting
         udef = New UnyoSetting
@@ -321,9 +321,9 @@ Public Class MasterDefaultsForm
                 ' through FK01_WriteUnyoInfo. A negative return stops at once, with strMsg set by
                 ' that call.
                 If upCnt = 0 Then
-                    typHachu = New AppFramework.gtypUnyoInfo
+                    typHachu = New FK01.gtypUnyoInfo
                     typHachu.SetItem("", "", m_UnyoDefLst(i).UNYO_KEY, "", m_UnyoDefLst(i).UNYO_VAL, 0, 0, "", "", "")
-                    If AppFramework.FK01_WriteUnyoInfo(typHachu, strMsg) < 0 Then
+                    If FK01.FK01_WriteUnyoInfo(typHachu, strMsg) < 0 Then
                         Exit Sub
                     End If
                 End If

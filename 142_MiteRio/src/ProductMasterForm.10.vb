@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ' 中段の表示対象（ワーク）
 
@@ -195,8 +195,8 @@ Partial Public Class ProductMasterForm
                             End If
 
                             'システムで使用する特定の項目コードが入力されたらエラー
-                            If (.Cells(i, m_cdCol).Text = AppFramework.gunyZEI_CD) OrElse _
-                               (.Cells(i, m_cdCol).Text = AppFramework.gunyNEBIKI_CD) Then
+                            If (.Cells(i, m_cdCol).Text = FK01.gunyZEI_CD) OrElse _
+                               (.Cells(i, m_cdCol).Text = FK01.gunyNEBIKI_CD) Then
                                 WW_ERRMSG = "指定されたコードはシステムで使用するため、登録できません"
                                 WW_ERR_ROW = i
                                 WW_ERR_COL = m_cdCol
@@ -304,21 +304,21 @@ Partial Public Class ProductMasterForm
                         ' flag cell converts to False.
                         If CInt(IIf(CBool(.Cells(i, 39).Value) = True, 1, 0)) = 1 Then
                             Select Case gunyKAIKEI_SOFT
-                                Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                                Case FKDef.genmKaikeiSoft.Bugyo_i
                                     If .Cells(i, 40).Text.Trim = "" Then
                                         WW_ERRMSG = "借方科目を指定してください"
                                         WW_ERR_ROW = i
                                         WW_ERR_COL = 40
                                         Exit Function
                                     End If
-                                Case FkDefinitions.genmKaikeiSoft.Yayoi
+                                Case FKDef.genmKaikeiSoft.Yayoi
                                     If .Cells(i, 41).Text.Trim = "" Then
                                         WW_ERRMSG = "借方科目を指定してください"
                                         WW_ERR_ROW = i
                                         WW_ERR_COL = 41
                                         Exit Function
                                     End If
-                                Case FkDefinitions.genmKaikeiSoft.Daijin
+                                Case FKDef.genmKaikeiSoft.Daijin
                                     If .Cells(i, 42).Text.Trim = "" Then
                                         WW_ERRMSG = "借方科目を指定してください"
                                         WW_ERR_ROW = i
@@ -331,21 +331,21 @@ Partial Public Class ProductMasterForm
                         '補助科目の入力チェック
                         If CInt(IIf(CBool(.Cells(i, 43).Value) = True, 1, 0)) = 1 Then
                             Select Case gunyKAIKEI_SOFT
-                                Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                                Case FKDef.genmKaikeiSoft.Bugyo_i
                                     If .Cells(i, 44).Text.Trim = "" Then
                                         WW_ERRMSG = "補助科目を指定してください"
                                         WW_ERR_ROW = i
                                         WW_ERR_COL = 44
                                         Exit Function
                                     End If
-                                Case FkDefinitions.genmKaikeiSoft.Yayoi
+                                Case FKDef.genmKaikeiSoft.Yayoi
                                     If .Cells(i, 45).Text.Trim = "" Then
                                         WW_ERRMSG = "補助科目を指定してください"
                                         WW_ERR_ROW = i
                                         WW_ERR_COL = 45
                                         Exit Function
                                     End If
-                                Case FkDefinitions.genmKaikeiSoft.Daijin
+                                Case FKDef.genmKaikeiSoft.Daijin
                                     If .Cells(i, 46).Text.Trim = "" Then
                                         WW_ERRMSG = "補助科目を指定してください"
                                         WW_ERR_ROW = i
@@ -476,19 +476,19 @@ Partial Public Class ProductMasterForm
 
             If Me.chkSyokeihiFl.Checked = True Then
                 Select Case gunyKAIKEI_SOFT
-                    Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                    Case FKDef.genmKaikeiSoft.Bugyo_i
                         If Me.txtBugyoKariKmk.Text.Trim = "" Then
                             WW_ERRMSG = "借方科目を指定してください"
                             Me.ActiveControl = txtBugyoKariKmk
                             Exit Function
                         End If
-                    Case FkDefinitions.genmKaikeiSoft.Yayoi
+                    Case FKDef.genmKaikeiSoft.Yayoi
                         If Me.txtYayoiKariKmk.Text.Trim = "" Then
                             WW_ERRMSG = "借方科目を指定してください"
                             Me.ActiveControl = txtYayoiKariKmk
                             Exit Function
                         End If
-                    Case FkDefinitions.genmKaikeiSoft.Daijin
+                    Case FKDef.genmKaikeiSoft.Daijin
                         If Me.txtDaijinKariKmk.Text.Trim = "" Then
                             WW_ERRMSG = "借方科目を指定してください"
                             Me.ActiveControl = txtDaijinKariKmk
@@ -499,19 +499,19 @@ Partial Public Class ProductMasterForm
 
             If Me.chkKariHjoFl.Checked = True Then
                 Select Case gunyKAIKEI_SOFT
-                    Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                    Case FKDef.genmKaikeiSoft.Bugyo_i
                         If Me.txtBugyoKariHjo.Text.Trim = "" Then
                             WW_ERRMSG = "補助科目を指定してください"
                             Me.ActiveControl = txtBugyoKariHjo
                             Exit Function
                         End If
-                    Case FkDefinitions.genmKaikeiSoft.Yayoi
+                    Case FKDef.genmKaikeiSoft.Yayoi
                         If Me.txtYayoiKariHjo.Text.Trim = "" Then
                             WW_ERRMSG = "補助科目を指定してください"
                             Me.ActiveControl = txtYayoiKariHjo
                             Exit Function
                         End If
-                    Case FkDefinitions.genmKaikeiSoft.Daijin
+                    Case FKDef.genmKaikeiSoft.Daijin
                         If Me.txtDaijinKariHjo.Text.Trim = "" Then
                             WW_ERRMSG = "補助科目を指定してください"
                             Me.ActiveControl = txtDaijinKariHjo

@@ -3,7 +3,7 @@ Imports GrapeCity.Win.Editors
 Imports VBReport.CellReport
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "更新"
     ''' <summary>商品情報の更新</summary>
@@ -210,9 +210,9 @@ Partial Public Class ProductMasterForm
                     strHin.ZAIKO_YOUHI = cboZaikoYouhi.SelectedItem.Tag
                     strHin.SOUKO_CD = txtSoukoCd.Text
                     If radLotFl_Lot.Checked = True Then
-                        strHin.LOT_FL = FkDefinitions.genmLotFl.Lot
+                        strHin.LOT_FL = FKDef.genmLotFl.Lot
                     Else
-                        strHin.LOT_FL = FkDefinitions.genmLotFl.Normal
+                        strHin.LOT_FL = FKDef.genmLotFl.Normal
                     End If
                     strHin.HIN_BNR_CD1 = txtHinBnrCd1.Text
                     strHin.HIN_BNR_CD2 = txtHinBnrCd2.Text
@@ -309,9 +309,9 @@ Partial Public Class ProductMasterForm
                     strHin.BIKOU2 = txtBikou2.Text
                     strHin.BIKOU3 = txtBikou3.Text
                     If radSiyoOn.Checked Then
-                        strHin.SIYO_KBN = FkDefinitions.genmSiyoKbn.SiyoOn
+                        strHin.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn
                     Else
-                        strHin.SIYO_KBN = FkDefinitions.genmSiyoKbn.SiyoOff
+                        strHin.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff
                     End If
                     strHin.INPMAN = gstrInpMan
                     ' The label is expected to read like "3回", which gives 3. Empty or non-numeric

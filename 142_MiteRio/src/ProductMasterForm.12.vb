@@ -6,7 +6,7 @@ Imports GrapeCity.Win.Editors
 Imports VBReport.Viewer
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     '================================================================================
     ' 個別画面表示項目初期化
@@ -17,7 +17,7 @@ Partial Public Class ProductMasterForm
 
         ' The mode label is prepared as "new" but stays hidden until a code passes validation.
         lblMode.Text = "新規"
-        lblMode.BackColor = AppFramework.gcolorModeNew
+        lblMode.BackColor = FK01.gcolorModeNew
         lblMode.Visible = False
 
         ' The detail body stays hidden until a code is accepted, so nothing can be entered before
@@ -33,10 +33,10 @@ Partial Public Class ProductMasterForm
         radSiyoOn.Checked = True
         lblKouseiNm.Text = "関係なし"
 
-        If AppFramework.gunyKNSK_INIT_JIGYOU = FkDefinitions.genmKnskInitJigyou.LoginJigyou Then
+        If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
             FK04.FK04_GetComboSelectIndex(cboJigyou, "", True, 0, 0)
         End If
-        cboZaikoYouhi.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M52_Main.m_listZaikoYouhi, FkDefinitions.genmZaikoYouhi.Youhi)
+        cboZaikoYouhi.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M52_Main.m_listZaikoYouhi, FKDef.genmZaikoYouhi.Youhi)
         lblSoukoRm.Text = ""
 
         radLotFl_Normal.Checked = True
@@ -48,7 +48,7 @@ Partial Public Class ProductMasterForm
         txtHinBnrCd5.Text = "" : lblHinBnrNm5.Text = ""
         txtHinBnrCd6.Text = "" : lblHinBnrNm6.Text = ""
 
-        If AppFramework.gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari Then
+        If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
             lblSyokeihiTitle.Visible = True
             chkSyokeihiFl.Visible = True
             chkSyokeihiFl.Enabled = True
@@ -63,13 +63,13 @@ Partial Public Class ProductMasterForm
             chkSyokeihiFl.Visible = False
         End If
 
-        If AppFramework.gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari Then
-            If AppFramework.gunyKAIKEI_SOFT = FkDefinitions.genmKaikeiSoft.Yayoi OrElse AppFramework.gunyKAIKEI_SOFT = FkDefinitions.genmKaikeiSoft.Bugyo_i OrElse AppFramework.gunyKAIKEI_SOFT = FkDefinitions.genmKaikeiSoft.Daijin Then
+        If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
+            If FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi OrElse FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i OrElse FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin Then
                 '勘定振替処理を行う
                 pnlKobetu4_Kamoku.Visible = True
 
-                Select Case AppFramework.gunyKAIKEI_SOFT
-                    Case FkDefinitions.genmKaikeiSoft.Yayoi
+                Select Case FK01.gunyKAIKEI_SOFT
+                    Case FKDef.genmKaikeiSoft.Yayoi
                         txtBugyoKariKmk.Visible = False
                         txtBugyoKariHjo.Visible = False
                         txtDaijinKariKmk.Visible = False
@@ -81,7 +81,7 @@ Partial Public Class ProductMasterForm
                         ' whichever set is visible appears in the same place.
                         txtYayoiKariKmk.Top = txtBugyoKariKmk.Top
                         txtYayoiKariHjo.Top = txtBugyoKariHjo.Top
-                    Case FkDefinitions.genmKaikeiSoft.Daijin
+                    Case FKDef.genmKaikeiSoft.Daijin
                         txtBugyoKariKmk.Visible = False
                         txtBugyoKariHjo.Visible = False
                         txtYayoiKariKmk.Visible = False
@@ -93,7 +93,7 @@ Partial Public Class ProductMasterForm
                         ' case above.
                         txtDaijinKariKmk.Top = txtBugyoKariKmk.Top
                         txtDaijinKariHjo.Top = txtBugyoKariHjo.Top
-                    Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                    Case FKDef.genmKaikeiSoft.Bugyo_i
                         txtBugyoKariKmk.Visible = True
                         txtBugyoKariHjo.Visible = True
                         txtYayoiKariKmk.Visible = False
@@ -114,16 +114,16 @@ Partial Public Class ProductMasterForm
         txtHiriSur.Value = 1
 
         '★計上方法
-        FK04.FK04_GetComboSelectIndex(cboKazeiUricd, AppFramework.gunyKAZEI_URI_CD, True, 0, 0)    '売上税区分
-        FK04.FK04_GetComboSelectIndex(cboKazeiSircd, AppFramework.gunyKAZEI_SIR_CD, True, 0, 0)    '仕入税区分
+        FK04.FK04_GetComboSelectIndex(cboKazeiUricd, FK01.gunyKAZEI_URI_CD, True, 0, 0)    '売上税区分
+        FK04.FK04_GetComboSelectIndex(cboKazeiSircd, FK01.gunyKAZEI_SIR_CD, True, 0, 0)    '仕入税区分
 
         ' The values from the default record further below replace these two selections, because
         ' they are set afterwards.
-        FK04.FK04_GetComboSelectIndex(cboTanaHou, AppFramework.gunyTANA_HOU, True, 0, 0)    '棚卸作成方法
-        FK04.FK04_GetComboSelectIndex(cboGenkaHou, AppFramework.gunyGENKA_HOU, True, 0, 0)    '原価計算方法
+        FK04.FK04_GetComboSelectIndex(cboTanaHou, FK01.gunyTANA_HOU, True, 0, 0)    '棚卸作成方法
+        FK04.FK04_GetComboSelectIndex(cboGenkaHou, FK01.gunyGENKA_HOU, True, 0, 0)    '原価計算方法
 
 
-        cboKakerituYouhi.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M52_Main.m_listKakerituYouhi, FkDefinitions.genmKakerituYouhi.Youhi)
+        cboKakerituYouhi.SelectedIndex = MasterDefinitions.GetValListIdx(MDL_M52_Main.m_listKakerituYouhi, FKDef.genmKakerituYouhi.Youhi)
 
         lblTokskRm.Text = ""
         lblSirskRm.Text = ""
@@ -132,7 +132,7 @@ Partial Public Class ProductMasterForm
         lblCnter.Text = "0回"
 
         'CASE単価の使用しない時に非表示にする
-        If AppFramework.gunyUSE_IRISU_CASE = FkDefinitions.genmUseIrisuCase.NotUse Then
+        If FK01.gunyUSE_IRISU_CASE = FKDef.genmUseIrisuCase.NotUse Then
             lblCaseTanka.Visible = False
             lblCaseNuki.Visible = False
             lblCaseKomi.Visible = False
@@ -178,7 +178,7 @@ Partial Public Class ProductMasterForm
         FK04.FK04_GetComboSelectIndex(cboTanaHou, typHin.TANA_HOU, True, 0, 0)  '棚卸作成方法
         FK04.FK04_GetComboSelectIndex(cboGenkaHou, typHin.GENKA_HOU, True, 0, 0)  '原価計算方法
 
-        If typHin.LOT_FL = FkDefinitions.genmLotFl.Lot Then
+        If typHin.LOT_FL = FKDef.genmLotFl.Lot Then
             radLotFl_Lot.Checked = True
             ' The radio that was just checked is passed as sender, so the shared handler sees
             ' which of the two lot options is selected.
@@ -279,8 +279,8 @@ Partial Public Class ProductMasterForm
             End If
 
             '特殊コードがシステムで使用中の場合
-            If txtCd.Text = AppFramework.gunyZEI_CD OrElse _
-               txtCd.Text = AppFramework.gunyNEBIKI_CD Then
+            If txtCd.Text = FK01.gunyZEI_CD OrElse _
+               txtCd.Text = FK01.gunyNEBIKI_CD Then
                 MessageBox.Show("指定されたコードはシステムで使用するため、登録できません",
                                 "商品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
@@ -360,7 +360,7 @@ Partial Public Class ProductMasterForm
 
 
                 pnlKobetuBody.Visible = True
-                lblMode.Text = "修正" : lblMode.BackColor = AppFramework.gcolorModeEdt : lblMode.Visible = True
+                lblMode.Text = "修正" : lblMode.BackColor = FK01.gcolorModeEdt : lblMode.Visible = True
 
                 With m_hinData(0)
 
@@ -377,7 +377,7 @@ Partial Public Class ProductMasterForm
                     cboTaniNm.Text = Trim(.TANI_NM)
 
                     '商品使用区分(Option)
-                    If .SIYO_KBN = FkDefinitions.genmSiyoKbn.SiyoOn Then
+                    If .SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn Then
                         radSiyoOn.Checked = True
                     Else
                         radSiyoOff.Checked = True
@@ -387,11 +387,11 @@ Partial Public Class ProductMasterForm
                     Select Case .KOUSEI_FL
                         ' A KOUSEI_FL outside these three cases leaves the label with the text it
                         ' already had.
-                        Case FkDefinitions.genmKouseiFl.KanseiHin
+                        Case FKDef.genmKouseiFl.KanseiHin
                             lblKouseiNm.Text = "完成品"
-                        Case FkDefinitions.genmKouseiFl.SetHin
+                        Case FKDef.genmKouseiFl.SetHin
                             lblKouseiNm.Text = "セット品"
-                        Case FkDefinitions.genmKouseiFl.Nasi
+                        Case FKDef.genmKouseiFl.Nasi
                             lblKouseiNm.Text = "関係なし"
                     End Select
 
@@ -402,7 +402,7 @@ Partial Public Class ProductMasterForm
                     lblSoukoRm.Text = .SOUKO_RM               '倉庫略称(表示のみ)
 
                     '個別登録商品のロット管理区分
-                    If .LOT_FL = FkDefinitions.genmLotFl.Lot Then
+                    If .LOT_FL = FKDef.genmLotFl.Lot Then
                         radLotFl_Lot.Checked = True
                     Else
                         radLotFl_Normal.Checked = True
@@ -423,7 +423,7 @@ Partial Public Class ProductMasterForm
                             .Enabled = True
                             .BackColor = Color.Transparent
                         End With
-                        If .LOT_FL = FkDefinitions.genmLotFl.Lot Then
+                        If .LOT_FL = FKDef.genmLotFl.Lot Then
                             cboZaikoYouhi.Enabled = False
                         Else
                             cboZaikoYouhi.Enabled = True
@@ -444,7 +444,7 @@ Partial Public Class ProductMasterForm
                     txtHinBnrCd6.Text = .HIN_BNR_CD6      '商品分類6コード
                     lblHinBnrNm6.Text = .HIN_BNR_NM6      '商品分類6名称
 
-                    If AppFramework.gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari Then
+                    If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                         ' Only 1 counts as checked. Any other value clears the box.
                         If .SYOKEIHI_FL = 1 Then
                             chkSyokeihiFl.Checked = True

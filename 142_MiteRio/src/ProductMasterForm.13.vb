@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "イベント処理"
 
@@ -201,7 +201,7 @@ Partial Public Class ProductMasterForm
             ' A failed update sends the user back to the top screen. errMsg is still empty here,
             ' so no message box is shown for this path.
             If CInt(e.Result) = -255 Then
-                AppFramework.FK01_FncToTopGamenEx(Me.Handle, errMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, errMsg)
             Else
                 If m_curTaisyo = enmTaisyo.Itiran Then
                     ' 一覧表示への遷移
@@ -368,8 +368,8 @@ Partial Public Class ProductMasterForm
         With txtTaniJur
             .orgMaxValue = 9999999
             .orgMinValue = 0
-            .SetDisplayFields(AppFramework.gKetaJUR_SYOSU_DISP, ",")
-            .SetInputFields(7, AppFramework.gKetaJUR_SYOSU_DISP, "")
+            .SetDisplayFields(FK01.gKetaJUR_SYOSU_DISP, ",")
+            .SetInputFields(7, FK01.gKetaJUR_SYOSU_DISP, "")
         End With
         With txtLeadTime
             .orgMaxValue = 9999
@@ -424,8 +424,8 @@ Partial Public Class ProductMasterForm
             With lstTanka(i)
                 .orgMaxValue = 999999999
                 .orgMinValue = 0
-                .SetDisplayFields(AppFramework.gKetaTANKA_SYOSU_DISP, ",")
-                .SetInputFields(9, AppFramework.gKetaTANKA_SYOSU_DISP, "")
+                .SetDisplayFields(FK01.gKetaTANKA_SYOSU_DISP, ",")
+                .SetInputFields(9, FK01.gKetaTANKA_SYOSU_DISP, "")
             End With
         Next i
 

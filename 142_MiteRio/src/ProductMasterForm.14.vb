@@ -7,7 +7,7 @@ Imports System.Reflection
 Imports GrapeCity.Win.Editors.Fields
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 #Region " Windows フォーム デザイナで生成されたコード "
 
     'メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。

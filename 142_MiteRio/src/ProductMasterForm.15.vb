@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' ControlAdded

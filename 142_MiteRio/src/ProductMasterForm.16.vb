@@ -1,6 +1,6 @@
 Partial Public Class ProductMasterForm
 
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "列挙体"
     'フォーム状態定義

@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "コンストラクタ"
 
@@ -30,10 +30,10 @@ Partial Public Class ProductMasterForm
             '------------------------------------------------------------------------------------------------------------
             'ローカルテーブル Kengen より権限取得
             'フォーム変数に各種権限を退避
-            m_kengenHyj = AppFramework.FK01_Kengen_CanSyokai(-1)
-            m_kengenAdd = AppFramework.FK01_Kengen_CanAdd(-1)
-            m_kengenEdt = AppFramework.FK01_Kengen_CanEdit(-1)
-            m_kengenDel = AppFramework.FK01_Kengen_CanDelete(-1)
+            m_kengenHyj = FK01.FK01_Kengen_CanSyokai(-1)
+            m_kengenAdd = FK01.FK01_Kengen_CanAdd(-1)
+            m_kengenEdt = FK01.FK01_Kengen_CanEdit(-1)
+            m_kengenDel = FK01.FK01_Kengen_CanDelete(-1)
 
             '------------------------------------------------------------------------------------------------------------
             _detailPanel.SendToBack()
@@ -55,13 +55,13 @@ Partial Public Class ProductMasterForm
             'クラス変数にオブジェクトを設定する
 
             '商品マスタを操作するためのオブジェクト
-            _product = New ProductData(AppFramework.gcnnMain)
+            _product = New ProductData(FK01.gcnnMain)
             '課税区分を操作するためのオブジェクト
-            _taxRate = New TaxRateClass(AppFramework.gcnnMain)
+            _taxRate = New TaxRateClass(FK01.gcnnMain)
             '倉庫マスタを操作するためのオブジェクト
-            m_clsSouko = New CLS_M50_Souko(AppFramework.gcnnMain)
+            m_clsSouko = New CLS_M50_Souko(FK01.gcnnMain)
             '品番枝番マスタを操作するためのオブジェクト
-            _productBanner = New ProductBannerClass(AppFramework.gcnnMain)
+            _productBanner = New ProductBannerClass(FK01.gcnnMain)
 
             '------------------------------------------------------------------------------------------------------------
             '商品マスタ全一覧格納用（通信毎に都度設定）
@@ -73,10 +73,10 @@ Partial Public Class ProductMasterForm
             MakeSentakuList()
 
             '------------------------------------------------------------------------------------------------------------
-            lblKikakuTitle.Text = AppFramework.gstrKIKAKU_TITLE
+            lblKikakuTitle.Text = FK01.gstrKIKAKU_TITLE
             ' Column 5 is one of the columns set up by SetSpdDefine above. This line must stay
             ' after that call and match its layout.
-            spdMaster.ActiveSheet.ColumnHeader.Cells(0, 5).Text = AppFramework.gstrKIKAKU_TITLE
+            spdMaster.ActiveSheet.ColumnHeader.Cells(0, 5).Text = FK01.gstrKIKAKU_TITLE
 
             '------------------------------------------------------------------------------------------------------------
             'GCエディタ関係
@@ -196,12 +196,12 @@ Partial Public Class ProductMasterForm
             m_grpSyosaiHeight = grpJokenSyosai.Height
 
             '------------------------------------------------------------------------------------------------------------
-            lblItiranHinBnr1.Text = AppFramework.gstrHIN_BNR1
-            lblItiranHinBnr2.Text = AppFramework.gstrHIN_BNR2
-            lblItiranHinBnr3.Text = AppFramework.gstrHIN_BNR3
-            lblItiranHinBnr4.Text = AppFramework.gstrHIN_BNR4
-            lblItiranHinBnr5.Text = AppFramework.gstrHIN_BNR5
-            lblItiranHinBnr6.Text = AppFramework.gstrHIN_BNR6
+            lblItiranHinBnr1.Text = FK01.gstrHIN_BNR1
+            lblItiranHinBnr2.Text = FK01.gstrHIN_BNR2
+            lblItiranHinBnr3.Text = FK01.gstrHIN_BNR3
+            lblItiranHinBnr4.Text = FK01.gstrHIN_BNR4
+            lblItiranHinBnr5.Text = FK01.gstrHIN_BNR5
+            lblItiranHinBnr6.Text = FK01.gstrHIN_BNR6
             '------------------------------------------------------------------------------------------------------------
             btnJokenSyosai_Click(Nothing, Nothing)
             '------------------------------------------------------------------------------------------------------------
@@ -224,11 +224,11 @@ Partial Public Class ProductMasterForm
             chkFindLotFl_Normal.Checked = True
 
             '------------------------------------------------------------------------------------------------------------
-            lblHinKbn1.Text = AppFramework.gstrHIN_KBN1
-            lblHinKbn2.Text = AppFramework.gstrHIN_KBN2
-            lblHinKbn3.Text = AppFramework.gstrHIN_KBN3
-            lblHinKbn4.Text = AppFramework.gstrHIN_KBN4
-            lblHinKbn5.Text = AppFramework.gstrHIN_KBN5
+            lblHinKbn1.Text = FK01.gstrHIN_KBN1
+            lblHinKbn2.Text = FK01.gstrHIN_KBN2
+            lblHinKbn3.Text = FK01.gstrHIN_KBN3
+            lblHinKbn4.Text = FK01.gstrHIN_KBN4
+            lblHinKbn5.Text = FK01.gstrHIN_KBN5
             ' Trim makes a blank or space-only name fall back to the placeholder.
             If Trim(lblHinKbn1.Text) = "" Then lblHinKbn1.Text = "名称未設定"
             If Trim(lblHinKbn2.Text) = "" Then lblHinKbn2.Text = "名称未設定"
@@ -240,7 +240,7 @@ Partial Public Class ProductMasterForm
             SetMaxMinValueKeta()
 
             '------------------------------------------------------------------------------------------------------------
-            If AppFramework.gunyKNSK_INIT_JIGYOU = FkDefinitions.genmKnskInitJigyou.LoginJigyou Then
+            If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 Dim cbo As Object = cboItiranJigyou
                 FK04_GetComboSelectIndex(cbo, "", True, 0, 0)
             End If
@@ -273,7 +273,7 @@ Partial Public Class ProductMasterForm
         Dim strErrMsgRtn As String = ""
         Try
             ' The framework items come first, so その他 is added after them at the end of the menu.
-            Call AppFramework.FK01_SetTitleMenu(titleMenu)
+            Call FK01.FK01_SetTitleMenu(titleMenu)
 
             'その他
             Dim titleMenu_Sonota As New ToolStripMenuItem '----- その他
@@ -326,7 +326,7 @@ Partial Public Class ProductMasterForm
             ' and "(&I)" included.
             If tmi.Tag IsNot Nothing Then
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-                AppFramework.FK01_OpenPg(CStr(tmi.Tag))
+                FK01.FK01_OpenPg(CStr(tmi.Tag))
                 ' This blocks the UI thread for one second with the wait cursor still showing.
                 System.Threading.Thread.Sleep(1000)
                 Me.Cursor = System.Windows.Forms.Cursors.Default
@@ -394,7 +394,7 @@ Partial Public Class ProductMasterForm
 
             '------------------------------------------------------------------------------------------------------------------------------
             'アクティブなPG情報としてローカルテーブルKanriへ登録(Load)
-            If Not AppFramework.FK01_UpdateActivePG(AppFramework.gstrPgID, Me.Handle, strErrMsgRtn) >= 0 Then
+            If Not FK01.FK01_UpdateActivePG(FK01.gstrPgID, Me.Handle, strErrMsgRtn) >= 0 Then
                 Exit Sub
             End If
 
@@ -407,26 +407,26 @@ Partial Public Class ProductMasterForm
             '------------------------------------------------------------------------------------------------------------------------------
             '前回の状態を復元
             '前回ウインドウステートの状態
-            If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "WindowState", iniVal) = 0 And iniVal <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", iniVal) = 0 And iniVal <> "" Then
                 If iniVal = CStr(FormWindowState.Maximized) Then
                     WindowState = FormWindowState.Maximized
                 ElseIf iniVal <> CStr(FormWindowState.Minimized) Then
                     '前回画面幅
-                    If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniVal) = 0 And iniVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", iniVal) = 0 And iniVal <> "" Then
                         ' CInt throws on a non-numeric value. The Catch then shows the message and
                         ' skips the rest of the restore and the panel display.
                         Me.Width = CInt(iniVal)
                     End If
                     '前回画面高さ
-                    If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniVal) = 0 And iniVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", iniVal) = 0 And iniVal <> "" Then
                         Me.Height = CInt(iniVal)
                     End If
                     '前回画面位置（上）
-                    If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenTop", iniVal) = 0 And iniVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", iniVal) = 0 And iniVal <> "" Then
                         Me.Top = CInt(iniVal)
                     End If
                     '前回画面位置（左）
-                    If Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenLeft", iniVal) = 0 And iniVal <> "" Then
+                    If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", iniVal) = 0 And iniVal <> "" Then
                         Me.Left = CInt(iniVal)
                     End If
                 End If
@@ -434,9 +434,9 @@ Partial Public Class ProductMasterForm
 
             ' A third start parameter (index 2) opens that item in the individual view and wins
             ' over the saved view. The length check keeps index 2 in range.
-            If AppFramework.gstrAddParam.Length > 2 Then
-                If ShowKobetuPanel(AppFramework.gstrAddParam(2)) < 0 Then Exit Sub
-            ElseIf Com05.Com05_IniGet(AppFramework.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", iniVal) = 0 And iniVal <> "" AndAlso iniVal = CStr(enmTaisyo.Itiran) Then
+            If FK01.gstrAddParam.Length > 2 Then
+                If ShowKobetuPanel(FK01.gstrAddParam(2)) < 0 Then Exit Sub
+            ElseIf Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", iniVal) = 0 And iniVal <> "" AndAlso iniVal = CStr(enmTaisyo.Itiran) Then
                 '前回が一覧画面の場合
                 If ShowItiranPanel() < 0 Then Exit Sub
             Else
@@ -488,17 +488,17 @@ Partial Public Class ProductMasterForm
         End If
 
         '操作履歴書き込み
-        AppFramework.FK01_WriteOpeLog("終了", "")
+        FK01.FK01_WriteOpeLog("終了", "")
 
         '終了時の状態を保存
-        Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CType(m_curTaisyo, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "SyokiGamen", CType(m_curTaisyo, String))
         ' Bounds are written even when the form is maximized or minimized. Load ignores them in
         ' those states.
-        Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
-        Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
-        Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
-        Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
-        Com05.Com05_IniSet(AppFramework.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", CType(Me.WindowState, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", CType(Me.Width, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", CType(Me.Height, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", CType(Me.Top, String))
+        Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", CType(Me.Left, String))
 
         '-------------------------------------------------------------------------------------------------------------------
         Call WriteSetteiFile()

@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 
@@ -85,17 +85,17 @@ Partial Public Class ProductMasterForm
                                                 <> 0 Then Exit Function
             ' Quantity and weight take their slot from AppFramework settings. Their ceiling of
             ' 9999999 is lower than the amount and unit price ceiling.
-            If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_SUR, AppFramework.gKetaSUR_SYOSU_DISP, 0, 9999999, _
+            If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, 0, 9999999, _
                             True, strMSG, True, True, True,
                             CellHorizontalAlignment.Right,
                             CellVerticalAlignment.Center, CellType.LeadingZero.Yes) _
                                                 <> 0 Then Exit Function
-            If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_JUR, AppFramework.gKetaJUR_SYOSU_DISP, 0, 9999999, _
+            If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, 0, 9999999, _
                             True, strMSG, True, True, True,
                             CellHorizontalAlignment.Right,
                             CellVerticalAlignment.Center, CellType.LeadingZero.Yes) _
                                                 <> 0 Then Exit Function
-            If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_TANKA, AppFramework.gKetaTANKA_SYOSU_DISP, 0, 999999999, _
+            If SpdComm.AddNamedStyle_Currency(spdMaster, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, 0, 999999999, _
                True, strMSG, True, True, True,
                CellHorizontalAlignment.Right,
                CellVerticalAlignment.Center, CellType.LeadingZero.Yes) _
@@ -123,7 +123,7 @@ Partial Public Class ProductMasterForm
                     .Width = 300
                 End With
                 With .Columns(5)
-                    .Label = AppFramework.gstrKIKAKU_TITLE '"規格"
+                    .Label = FK01.gstrKIKAKU_TITLE '"規格"
                     .Width = 300
                 End With
                 With .Columns(6)
@@ -177,56 +177,56 @@ Partial Public Class ProductMasterForm
                 ' column shares its header with the name column to its right, for 27 to 38.
                 .ColumnHeader.Cells(0, 27).ColumnSpan = 2
                 With .Columns(27)
-                    .Label = AppFramework.gstrHIN_BNR1
+                    .Label = FK01.gstrHIN_BNR1
                     .Width = 60
                 End With
                 With .Columns(28)
-                    .Label = AppFramework.gstrHIN_BNR1 + "名称"
+                    .Label = FK01.gstrHIN_BNR1 + "名称"
                     .Width = 150
                 End With
                 .ColumnHeader.Cells(0, 29).ColumnSpan = 2
                 With .Columns(29)
-                    .Label = AppFramework.gstrHIN_BNR2
+                    .Label = FK01.gstrHIN_BNR2
                     .Width = 60
                 End With
                 With .Columns(30)
-                    .Label = AppFramework.gstrHIN_BNR2 + "名称"
+                    .Label = FK01.gstrHIN_BNR2 + "名称"
                     .Width = 150
                 End With
                 .ColumnHeader.Cells(0, 31).ColumnSpan = 2
                 With .Columns(31)
-                    .Label = AppFramework.gstrHIN_BNR3
+                    .Label = FK01.gstrHIN_BNR3
                     .Width = 60
                 End With
                 With .Columns(32)
-                    .Label = AppFramework.gstrHIN_BNR3 + "名称"
+                    .Label = FK01.gstrHIN_BNR3 + "名称"
                     .Width = 150
                 End With
                 .ColumnHeader.Cells(0, 33).ColumnSpan = 2
                 With .Columns(33)
-                    .Label = AppFramework.gstrHIN_BNR4
+                    .Label = FK01.gstrHIN_BNR4
                     .Width = 60
                 End With
                 With .Columns(34)
-                    .Label = AppFramework.gstrHIN_BNR4 + "名称"
+                    .Label = FK01.gstrHIN_BNR4 + "名称"
                     .Width = 150
                 End With
                 .ColumnHeader.Cells(0, 35).ColumnSpan = 2
                 With .Columns(35)
-                    .Label = AppFramework.gstrHIN_BNR5
+                    .Label = FK01.gstrHIN_BNR5
                     .Width = 60
                 End With
                 With .Columns(36)
-                    .Label = AppFramework.gstrHIN_BNR5 + "名称"
+                    .Label = FK01.gstrHIN_BNR5 + "名称"
                     .Width = 150
                 End With
                 .ColumnHeader.Cells(0, 37).ColumnSpan = 2
                 With .Columns(37)
-                    .Label = AppFramework.gstrHIN_BNR6
+                    .Label = FK01.gstrHIN_BNR6
                     .Width = 60
                 End With
                 With .Columns(38)
-                    .Label = AppFramework.gstrHIN_BNR6 + "名称"
+                    .Label = FK01.gstrHIN_BNR6 + "名称"
                     .Width = 100
                 End With
 
@@ -265,7 +265,7 @@ Partial Public Class ProductMasterForm
                 End With
 
                 ' 後で消してる
-                If AppFramework.gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari Then
+                If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                     ' Column 39 shows only when the MIHARAI option is Ari. The debit columns
                     ' further down also require this option.
                     .Columns(39).Visible = True
@@ -274,28 +274,28 @@ Partial Public Class ProductMasterForm
                 End If
 
                 ' 後で消してる
-                If AppFramework.gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari AndAlso
-                    (AppFramework.gunyKAIKEI_SOFT = FkDefinitions.genmKaikeiSoft.Yayoi OrElse
-                    AppFramework.gunyKAIKEI_SOFT = FkDefinitions.genmKaikeiSoft.Bugyo_i OrElse
-                    AppFramework.gunyKAIKEI_SOFT = FkDefinitions.genmKaikeiSoft.Daijin) Then
+                If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari AndAlso
+                    (FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Yayoi OrElse
+                    FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Bugyo_i OrElse
+                    FK01.gunyKAIKEI_SOFT = FKDef.genmKaikeiSoft.Daijin) Then
 
                     ' Each accounting program keeps one pair of the three debit account and
                     ' sub-account columns. Bugyo_i keeps 40 and 44, Yayoi keeps 41 and 45, and
                     ' Daijin keeps 42 and 46. Column 43 stays visible in all three cases.
-                    Select Case AppFramework.gunyKAIKEI_SOFT
-                        Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                    Select Case FK01.gunyKAIKEI_SOFT
+                        Case FKDef.genmKaikeiSoft.Bugyo_i
                             .Columns(41).Visible = False
                             .Columns(45).Visible = False
                             .Columns(42).Visible = False
                             .Columns(46).Visible = False
 
-                        Case FkDefinitions.genmKaikeiSoft.Yayoi
+                        Case FKDef.genmKaikeiSoft.Yayoi
                             .Columns(40).Visible = False
                             .Columns(44).Visible = False
                             .Columns(42).Visible = False
                             .Columns(46).Visible = False
 
-                        Case FkDefinitions.genmKaikeiSoft.Daijin
+                        Case FKDef.genmKaikeiSoft.Daijin
                             .Columns(40).Visible = False
                             .Columns(44).Visible = False
                             .Columns(41).Visible = False
@@ -368,7 +368,7 @@ Partial Public Class ProductMasterForm
                 End With
                 ' Column 22 is hidden when case quantity is not used, the same rule that hides the
                 ' case unit prices at 72 and 73.
-                If AppFramework.gunyUSE_IRISU_CASE = FkDefinitions.genmUseCase.None Then
+                If FK01.gunyUSE_IRISU_CASE = FKDef.genmUseCase.None Then
                     .Columns(22).Visible = False
                 End If
 
@@ -445,7 +445,7 @@ Partial Public Class ProductMasterForm
                     .Label = "標準売上ｹｰｽ単価" & vbCrLf & "(税込)"
                     .Width = 120
                 End With
-                If AppFramework.gunyUSE_IRISU_CASE = FkDefinitions.genmUseCase.None Then
+                If FK01.gunyUSE_IRISU_CASE = FKDef.genmUseCase.None Then
                     .Columns(72).Visible = False    ' 入数使用しない場合はケース単価全て不要に
                     .Columns(73).Visible = False    ' 入数使用しない場合はケース単価全て不要に
                 End If

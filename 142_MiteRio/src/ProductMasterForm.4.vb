@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' Sets column-level edit rights for rows PI_FirstRow to PI_LastRow. Only the first row's
@@ -141,7 +141,7 @@ Partial Public Class ProductMasterForm
                 End If
 
                 'ミハライオプション有りの場合
-                If AppFramework.gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari Then
+                If FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
 
                     ' A value above 0 in column 1 locks column 39, but the check on column 39's
                     ' value below still runs.

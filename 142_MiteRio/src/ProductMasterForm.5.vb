@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     Private Sub spdMaster_ButtonClicked(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles spdMaster.ButtonClicked
         Dim strMsg As String = ""
@@ -37,7 +37,7 @@ Partial Public Class ProductMasterForm
                 ' Cell locks depend on the checkbox states just set, so they are re-applied before
                 ' the row is marked changed.
                 SetSpdCellLock_ByVal(e.Row, e.Row, strMsg)
-                spdMaster.ActiveSheet.RowHeader.Rows(e.Row).BackColor = AppFramework.gcolorChangeRow
+                spdMaster.ActiveSheet.RowHeader.Rows(e.Row).BackColor = FK01.gcolorChangeRow
                 spdMaster.ActiveSheet.Cells(e.Row, m_chgCol).Value = "1"
                 SubChangeMode(MyMode.ItiranChanged)
         End Select
@@ -476,7 +476,7 @@ Partial Public Class ProductMasterForm
                 ' how changed rows are told apart.
                 If blnChange Then
                     .Cells(m_curRow, m_chgCol).Value = "1"
-                    .RowHeader.Rows(m_curRow).BackColor = AppFramework.gcolorChangeRow
+                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
                     Select Case m_curCol
                         ' Column 15 holds the code the column-16 combo has just written. Code 1
                         ' forces columns 11/12 to code 1 and columns 17-20 to code 21, and clears

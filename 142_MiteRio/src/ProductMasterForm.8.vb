@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "変数"
     '★一覧データ

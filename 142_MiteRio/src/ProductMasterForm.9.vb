@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports FarPoint.Win.Spread
 
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
     'スプレッドのスタイル名定数
@@ -32,7 +32,7 @@ Partial Public Class ProductMasterForm
                 SubChangeMode(MyMode.InitErr)
 
                 '後処理
-                AppFramework.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
+                FK01.FK01_FncToTopGamenEx(Me.Handle, strErrMsg)
                 ' Return inside Try still runs Finally, which re-enables the form and stops the
                 ' progress display. strErrMsg is still empty on this path, so no message box
                 ' appears.
@@ -321,9 +321,9 @@ Partial Public Class ProductMasterForm
                     '構成フラグ
                     Select Case m_hinData(ii).KOUSEI_FL
                         ' A KOUSEI_FL that is neither KanseiHin nor SetHin is shown as unrelated.
-                        Case FkDefinitions.genmKouseiFl.KanseiHin
+                        Case FKDef.genmKouseiFl.KanseiHin
                             sv.Cells(ii, 111).Text = "完成品"
-                        Case FkDefinitions.genmKouseiFl.SetHin
+                        Case FKDef.genmKouseiFl.SetHin
                             sv.Cells(ii, 111).Text = "セット品"
                         Case Else
                             sv.Cells(ii, 111).Text = "関係なし"
@@ -360,7 +360,7 @@ Partial Public Class ProductMasterForm
                     End If
 
                     'ロット管理する場合
-                    If m_hinData(ii).LOT_FL = FkDefinitions.genmLotFl.Lot Then
+                    If m_hinData(ii).LOT_FL = FKDef.genmLotFl.Lot Then
                         ' For lot-managed rows, columns 11 to 12 and 39 become uneditable. Column
                         ' 39 is also explicitly locked on the next line.
                         SpdComm.SetCellState(Me.spdMaster.ActiveSheet, ii, 11, ii, 12, SpdComm.genmCellState.UnEditable_Skip)     '在庫計上区分（入力不可）
@@ -651,7 +651,7 @@ Partial Public Class ProductMasterForm
                 If Me.spdMaster.ActiveSheet.RowCount > Me.m_curRow And Me.m_curRow >= 0 Then
                     ' Column 3 holds the product code, as filled by the loader. The log entry is
                     ' written before the panel is shown.
-                    AppFramework.FK01_WriteOpeLog("個別表示", "商品コード: " & SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, Me.m_curRow, 3))
+                    FK01.FK01_WriteOpeLog("個別表示", "商品コード: " & SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, Me.m_curRow, 3))
                     ShowKobetuPanel(SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, Me.m_curRow, 3))
                 Else
                     ShowKobetuPanel("")
@@ -698,7 +698,7 @@ Partial Public Class ProductMasterForm
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             'ログに操作内容を記録
-            AppFramework.FK01_WriteOpeLog("削除", "商品コード: " & txtCd.Text)
+            FK01.FK01_WriteOpeLog("削除", "商品コード: " & txtCd.Text)
 
             '削除処理
             If MDL_M52_Main._product.FncDelete(txtCd.Text, True, strErrMsg) < 0 Then

@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents pnlItiran As System.Windows.Forms.Panel
     Friend WithEvents _detailPanel As System.Windows.Forms.Panel

@@ -12,7 +12,7 @@ Imports GrapeCity.Win.Editors.Fields
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ProductMasterForm
-    Inherits BaseEntryForm
+    Inherits FRM_COM01_001
 
 #Region "定数"
 

@@ -62,7 +62,7 @@ Public Class ProductPrintSettingsForm
             ExcludeUnusedCheck.Checked = True
             radShift_JIS.Checked = True
             '外貨利用あり　なら　文字コード選択できるように
-            If gunyGAIKOKU_RIYO = FkDefinitions.genmKyokaKbn.Ari Then
+            If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                 lblMojiCode_Title.Visible = True
                 pnlMojiCode.Visible = True
             Else
@@ -113,11 +113,11 @@ Public Class ProductPrintSettingsForm
         Me.Close()
     End Sub
     Private Sub btnPreview_Click(sender As Object, e As EventArgs) Handles btnPreview.Click
-        AppFramework.FK01_WriteOpeLog("プレビュー", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+        FK01.FK01_WriteOpeLog("プレビュー", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
         ReportPrint(True)
     End Sub
     Private Sub btnPrint_Click(sender As Object, e As EventArgs) Handles btnPrint.Click
-        AppFramework.FK01_WriteOpeLog("印刷", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+        FK01.FK01_WriteOpeLog("印刷", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
         ReportPrint(False)
     End Sub
 
@@ -203,40 +203,40 @@ Public Class ProductPrintSettingsForm
                     End If
                     ' Formats are applied at the current offset, so they are repeated for every
                     ' record rather than set once per report.
-                    .Cell("**標準原価単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準売上単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準仕入単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準原価単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準売上単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準仕入単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準原価ケース単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準原価ケース単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準仕入単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準仕入単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準仕入ケース単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準仕入ケース単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準売上単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準売上単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準売上ケース単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**標準売上ケース単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価１税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価１税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価２税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価２税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価３税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価３税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価４税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**売上単価４税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**在庫単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終仕入単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終仕入単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終仕入ケース単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終仕入ケース単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終売上単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終売上単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終売上ケース単価税抜", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**最終売上ケース単価税込", 0, pageNum).Attr.Format = AppFramework.gstrFmtTankaSyosuDisp
-                    .Cell("**単位重量", 0, pageNum).Attr.Format = AppFramework.gstrFmtJurSyosuDisp
+                    .Cell("**標準原価単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準売上単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準仕入単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準原価単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準売上単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準仕入単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準原価ケース単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準原価ケース単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準仕入単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準仕入単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準仕入ケース単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準仕入ケース単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準売上単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準売上単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準売上ケース単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**標準売上ケース単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価１税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価１税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価２税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価２税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価３税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価３税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価４税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**売上単価４税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**在庫単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終仕入単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終仕入単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終仕入ケース単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終仕入ケース単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終売上単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終売上単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終売上ケース単価税抜", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**最終売上ケース単価税込", 0, pageNum).Attr.Format = FK01.gstrFmtTankaSyosuDisp
+                    .Cell("**単位重量", 0, pageNum).Attr.Format = FK01.gstrFmtJurSyosuDisp
                     .Cell("**標準入数", 0, pageNum).Attr.Format = "#,##0"
                     .Cell("**商品コード", 0, pageNum).Value = dtHin(i).CD
                     .Cell("**商品カナ", 0, pageNum).Value = dtHin(i).KM
@@ -278,18 +278,18 @@ Public Class ProductPrintSettingsForm
                     ' Accounting cells are written only with the MIHARAI option. The three 借方
                     ' cells take the columns of whichever product gunyKAIKEI_SOFT names; any other
                     ' value leaves them unwritten.
-                    If gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari Then
+                    If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                         .Cell("**諸経費区分", 0, pageNum).Value = dtHin(i).SYOKEIHI_FL
                         Select Case gunyKAIKEI_SOFT
-                            Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                            Case FKDef.genmKaikeiSoft.Bugyo_i
                                 .Cell("**借方科目", 0, pageNum).Value = dtHin(i).BUGYO_KARI_KMK
                                 .Cell("**借方補助使用", 0, pageNum).Value = dtHin(i).BUGYO_KARI_HJO_FL
                                 .Cell("**借方補助", 0, pageNum).Value = dtHin(i).BUGYO_KARI_HJO
-                            Case FkDefinitions.genmKaikeiSoft.Yayoi
+                            Case FKDef.genmKaikeiSoft.Yayoi
                                 .Cell("**借方科目", 0, pageNum).Value = dtHin(i).YAYOI_KARI_KMK
                                 .Cell("**借方補助使用", 0, pageNum).Value = dtHin(i).YAYOI_KARI_HJO_FL
                                 .Cell("**借方補助", 0, pageNum).Value = dtHin(i).YAYOI_KARI_HJO
-                            Case FkDefinitions.genmKaikeiSoft.Daijin
+                            Case FKDef.genmKaikeiSoft.Daijin
                                 .Cell("**借方科目", 0, pageNum).Value = dtHin(i).DAIJIN_KARI_KMK
                                 .Cell("**借方補助使用", 0, pageNum).Value = dtHin(i).DAIJIN_KARI_HJO_FL
                                 .Cell("**借方補助", 0, pageNum).Value = dtHin(i).DAIJIN_KARI_HJO
@@ -355,16 +355,16 @@ Public Class ProductPrintSettingsForm
                     .Cell("**備考", 0, pageNum).Value = dtHin(i).BIKOU
                     .Cell("**備考2", 0, pageNum).Value = dtHin(i).BIKOU2
                     .Cell("**備考3", 0, pageNum).Value = dtHin(i).BIKOU3
-                    If dtHin(i).SIYO_KBN = FkDefinitions.genmSiyoKbn.SiyoOn Then
+                    If dtHin(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn Then
                         .Cell("**使用区分", 0, pageNum).Value = "使用する"
                     Else
                         .Cell("**使用区分", 0, pageNum).Value = "使用しない"
                     End If
                     ' Same three-way mapping as in both exports; keep them in step.
                     Select Case dtHin(i).KOUSEI_FL
-                        Case FkDefinitions.genmKouseiFl.KanseiHin
+                        Case FKDef.genmKouseiFl.KanseiHin
                             .Cell("**完成品/ｾｯﾄ品", 0, pageNum).Value = "完成品"
-                        Case FkDefinitions.genmKouseiFl.SetHin
+                        Case FKDef.genmKouseiFl.SetHin
                             .Cell("**完成品/ｾｯﾄ品", 0, pageNum).Value = "セット品"
                         Case Else
                             .Cell("**完成品/ｾｯﾄ品", 0, pageNum).Value = "関係なし"
@@ -524,12 +524,12 @@ Public Class ProductPrintSettingsForm
                 Exit Sub
             End Try
             If CType(sender, Control).Name = "btnExcel" Then
-                AppFramework.FK01_WriteOpeLog("エクセル", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+                FK01.FK01_WriteOpeLog("エクセル", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
                 ' MakeExcel_Direct opens the finished file itself, so only the text path shows a
                 ' completion message.
                 If MakeExcel_Direct(fExcelForm.m_SelCol, fExcelForm.m_FileName, strMsg) < 0 Then Exit Sub
             Else
-                AppFramework.FK01_WriteOpeLog("テキスト", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
+                FK01.FK01_WriteOpeLog("テキスト", "商品コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
                 If MakeTxt(fExcelForm.m_SelCol, _
                             fExcelForm.m_FileName, _
                             fExcelForm.m_ColTitle, _
@@ -731,7 +731,7 @@ Public Class ProductPrintSettingsForm
 
             ' The 借方 columns keep the same Japanese titles for every ledger product; only SqlColNm
             ' changes with gunyKAIKEI_SOFT.
-            If gunyMIHARAI_OPTION = FkDefinitions.genmMiharaiOption.Ari Then
+            If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                 gt.Initialize()
                 gt.JpnColNm = "諸経費区分"
                 gt.SqlColNm = "SYOKEIHI_FL"
@@ -741,7 +741,7 @@ Public Class ProductPrintSettingsForm
                 gt.checked = False
                 .Add(gt)
                 Select Case gunyKAIKEI_SOFT
-                    Case FkDefinitions.genmKaikeiSoft.Bugyo_i
+                    Case FKDef.genmKaikeiSoft.Bugyo_i
                         gt.Initialize()
                         gt.JpnColNm = "借方科目"
                         gt.SqlColNm = "BUGYO_KARI_KMK"
@@ -760,7 +760,7 @@ Public Class ProductPrintSettingsForm
                         gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
-                    Case FkDefinitions.genmKaikeiSoft.Yayoi
+                    Case FKDef.genmKaikeiSoft.Yayoi
                         gt.Initialize()
                         gt.JpnColNm = "借方科目"
                         gt.SqlColNm = "YAYOI_KARI_KMK"
@@ -779,7 +779,7 @@ Public Class ProductPrintSettingsForm
                         gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
-                    Case FkDefinitions.genmKaikeiSoft.Daijin
+                    Case FKDef.genmKaikeiSoft.Daijin
                         gt.Initialize()
                         gt.JpnColNm = "借方科目"
                         gt.SqlColNm = "DAIJIN_KARI_KMK"
@@ -1398,10 +1398,10 @@ Public Class ProductPrintSettingsForm
                                 ' CType and CStr cannot convert DBNull, so a null in any converted
                                 ' column raises InvalidCastException and the whole export ends
                                 ' with the error message.
-                                Select Case CType(tbl.Rows(rowNO)(wkStr), FkDefinitions.genmKouseiFl)
-                                    Case FkDefinitions.genmKouseiFl.KanseiHin
+                                Select Case CType(tbl.Rows(rowNO)(wkStr), FKDef.genmKouseiFl)
+                                    Case FKDef.genmKouseiFl.KanseiHin
                                         txtLine = txtLine & "完成品"
-                                    Case FkDefinitions.genmKouseiFl.SetHin
+                                    Case FKDef.genmKouseiFl.SetHin
                                         txtLine = txtLine & "セット品"
                                     Case Else
                                         txtLine = txtLine & "関係なし"
@@ -1600,10 +1600,10 @@ Public Class ProductPrintSettingsForm
                         wkStr = PI_OutList(colNO).SqlColNm
                         Select Case PI_OutList(colNO).JpnColNm
                             Case "完成品/ｾｯﾄ品"
-                                Select Case CType(.Item(wkStr), FkDefinitions.genmKouseiFl)
-                                    Case FkDefinitions.genmKouseiFl.KanseiHin
+                                Select Case CType(.Item(wkStr), FKDef.genmKouseiFl)
+                                    Case FKDef.genmKouseiFl.KanseiHin
                                         ExcelApp.Cells(recIdx, colNO + 1).Value = "完成品"
-                                    Case FkDefinitions.genmKouseiFl.SetHin
+                                    Case FKDef.genmKouseiFl.SetHin
                                         ExcelApp.Cells(recIdx, colNO + 1).Value = "セット品"
                                     Case Else
                                         ExcelApp.Cells(recIdx, colNO + 1).Value = "関係なし"
