@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.Math
 
-Module TaxRounding
+Module Com07
 
     '================================================
     ' 物件名：Com07.VB

@@ -1,0 +1,126 @@
+Option Explicit On
+
+Imports System.IO
+Imports System.Text
+Imports Xunit
+
+''' <summary>
+''' Com01（データベース接続）の戻り値・トランザクション・.udl の読み込み。
+''' SQL Server の代替（stubs/sqlserver、127.0.0.1、既定ポート 1433、MSSQL_PORT で変更）が動いていること。
+''' 作業用の表 ZT_COM01_TEST をテストごとに作り直す。
+''' </summary>
+Public Class Com01Tests
+    Implements IDisposable
+
+    Private ReadOnly m_dir As String
+    Private ReadOnly m_udl As String
+    Private ReadOnly m_cnn As Com01
+
+    Public Sub New()
+        m_dir = Path.Combine(Path.GetTempPath(), "Com01Tests_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(m_dir)
+        m_udl = Path.Combine(m_dir, "MainDB.udl")
+        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
+        Dim server As String = "127.0.0.1" & If(String.IsNullOrEmpty(port), "", "," & port)
+        ' MakeUDLFile（074）と同じ形の UTF-16 ファイル
+        File.WriteAllText(m_udl, "[oledb]" & vbCrLf &
+                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
+                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=" & server & vbCrLf,
+                          Encoding.Unicode)
+        m_cnn = NewConnection()
+        m_cnn.RunSql("DROP TABLE IF EXISTS ZT_COM01_TEST")
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql("CREATE TABLE ZT_COM01_TEST (KAISYA_CD varchar(4) NOT NULL, CD varchar(10) NOT NULL, NM nvarchar(20) NULL, CONSTRAINT PK_ZT_COM01_TEST PRIMARY KEY (KAISYA_CD, CD))"))
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql("INSERT INTO ZT_COM01_TEST (KAISYA_CD, CD, NM) VALUES ('0001', 'A', N'商品A')"))
+    End Sub
+
+    Private Function NewConnection() As Com01
+        Dim c As New Com01
+        Assert.Equal(0, c.SetConnectionString("", m_udl))
+        c.m_logDir = m_dir
+        Return c
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        m_cnn.RollBack()
+        m_cnn.RunSql("DROP TABLE IF EXISTS ZT_COM01_TEST")
+        m_cnn.Dispose()
+        Try
+            Directory.Delete(m_dir, True)
+        Catch
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Udl_GivesServerAndDatabase_AndOpens()
+        Assert.Equal("MiteRio", m_cnn.DatabaseNm)
+        Assert.StartsWith("127.0.0.1", m_cnn.DBServerNm)
+        Assert.Equal(Com01Def.genmDBServerFl.Local, m_cnn.m_DBServerFl)
+        Assert.Equal(0, m_cnn.Open())
+    End Sub
+
+    <Fact>
+    Public Sub ExecuteAdapter_RowsGiveOk_NoRowsGiveInvWithTable()
+        Dim ds As New DataSet
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.ExecuteAdapter("SELECT NM FROM ZT_COM01_TEST WHERE CD = 'A'", ds, ""))
+        Assert.Equal("商品A", CStr(ds.Tables(0).Rows(0)("NM")))
+
+        Dim ds2 As New DataSet
+        Assert.Equal(Com01Def.Com01Err.Inv, m_cnn.ExecuteAdapter("SELECT NM FROM ZT_COM01_TEST WHERE CD = 'Z'", ds2, "Denpyo"))
+        Assert.Equal(0, ds2.Tables("Denpyo").Rows.Count)
+
+        Assert.True(m_cnn.ExecuteAdapter("SELECT NM FROM NO_SUCH_TABLE", New DataSet, "") < 0)
+    End Sub
+
+    <Fact>
+    Public Sub RunSql_CountsRows_AndDuplicateKeyGivesPrKeyErr()
+        Dim cnt As Integer = -1
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql("UPDATE ZT_COM01_TEST SET NM = N'更新' WHERE CD = 'A'", cnt))
+        Assert.Equal(1, cnt)
+        Assert.Equal(Com01Def.Com01Err.PrKeyErr, m_cnn.RunSql("INSERT INTO ZT_COM01_TEST (KAISYA_CD, CD, NM) VALUES ('0001', 'A', N'重複')", cnt))
+    End Sub
+
+    <Fact>
+    Public Sub Commit_Keeps_RollBack_Undoes()
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.BeginTrans())
+        m_cnn.RunSql("INSERT INTO ZT_COM01_TEST (KAISYA_CD, CD) VALUES ('0001', 'B')")
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.Commit())
+
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.BeginTrans())
+        m_cnn.RunSql("INSERT INTO ZT_COM01_TEST (KAISYA_CD, CD) VALUES ('0001', 'C')")
+        m_cnn.RollBack()
+        ' トランザクションがなくても RollBack は害がない
+        m_cnn.RollBack()
+
+        ' Close の後も同じインスタンスで続けられる
+        m_cnn.Close()
+        Dim ds As New DataSet
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.ExecuteAdapter("SELECT CD FROM ZT_COM01_TEST ORDER BY CD", ds, ""))
+        Assert.Equal(New String() {"A", "B"}, ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CD"))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub RowLockedByAnotherConnection_GivesLockErr()
+        Dim saved As Integer = Com01Def.C_lockTimeout
+        Dim other As Com01 = Nothing
+        Try
+            Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.BeginTrans())
+            Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.ExecuteAdapter("SELECT CD FROM ZT_COM01_TEST WITH (UPDLOCK) WHERE CD = 'A'", New DataSet, ""))
+
+            Com01Def.C_lockTimeout = 500
+            other = NewConnection()
+            Assert.Equal(Com01Def.Com01Err.LockErr, other.RunSql("UPDATE ZT_COM01_TEST SET NM = N'x' WHERE CD = 'A'", 0))
+        Finally
+            Com01Def.C_lockTimeout = saved
+            m_cnn.RollBack()
+            If other IsNot Nothing Then other.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub GetSvrTime_GivesServerDateInBothForms()
+        Dim full As String = m_cnn.GetSvrTime(False)
+        Dim ymd As String = m_cnn.GetSvrTime(True)
+        Assert.Matches("^\d{4}/\d{2}/\d{2} \d{2}:\d{2}:\d{2}$", full)
+        Assert.Equal(CDate(full).ToString("yyyyMMdd"), ymd)
+    End Sub
+End Class
