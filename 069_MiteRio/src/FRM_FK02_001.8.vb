@@ -11,10 +11,6 @@ Partial Public Class FRM_FK02_001
         Km
         Nm
     End Enum
-    Private Enum enmBasyo As Integer
-        Fukumu
-        Hajimaru
-    End Enum
     Private Enum enmBusyo As Integer
         Cd
         Nm
@@ -85,14 +81,6 @@ Partial Public Class FRM_FK02_001
         Nm1
         Nm2
         ColEnd
-    End Enum
-    Private Enum enmSort As Integer
-        Cd
-        Km
-    End Enum
-    Private Enum enmSortType As Integer
-        Asc
-        Desc
     End Enum
     Private Enum enmSoufu As Integer
         Cd

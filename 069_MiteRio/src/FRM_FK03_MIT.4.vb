@@ -12,17 +12,6 @@ Partial Public Class FRM_FK03_MIT
     Inherits System.Windows.Forms.Form
 
 #Region " 定数／変数定義 "
-    Private Const C_MITDSP_EXENAME As String = "FkHb_D01S.exe"  '起動するPGのファイル名
-
-    ''' <summary>
-    ''' This blocks the calling thread. It is used only inside bgwKick_DoWork, so the UI thread
-    ''' keeps running.
-    ''' </summary>
-    <Runtime.InteropServices.DllImport("kernel32", SetLastError:=True, _
-                                        ExactSpelling:=True, _
-                                        CharSet:=Runtime.InteropServices.CharSet.Ansi)> _
-    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
-    End Sub
 
 #End Region
 
