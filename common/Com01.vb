@@ -219,7 +219,12 @@ Public Class Com01
     ''' SELECT を実行して ds に表を作る。tableName が空なら ds.Tables(0) になる。
     ''' </summary>
     ''' <returns>Ok=行あり、Inv=行なし（表はある）、LockErr、負数=異常</returns>
-    Public Function ExecuteAdapter(ByVal sql As String, ByRef ds As DataSet, Optional ByVal tableName As String = "") As Com01Def.Com01Err
+    Public Function ExecuteAdapter(ByVal sql As String, ByRef ds As DataSet) As Com01Def.Com01Err
+        Return ExecuteAdapter(sql, ds, "")
+    End Function
+
+    ''' <summary>SELECT を実行して ds に表を作る。値は prms（@名前）で渡す。</summary>
+    Public Function ExecuteAdapter(ByVal sql As String, ByRef ds As DataSet, ByVal tableName As String, ParamArray prms() As SqlParameter) As Com01Def.Com01Err
         m_errMsg = ""
         If sql Is Nothing OrElse sql.Trim = "" Then
             m_errMsg = "SQL文が指定されていません。"
@@ -229,9 +234,10 @@ Public Class Com01
         Dim nm As String = If(tableName Is Nothing OrElse tableName = "", "Table", tableName)
         Try
             If Open() <> Com01Def.Com01Err.Ok Then Return Com01Def.Com01Err.Err
-            Using cmd As SqlCommand = NewCommand(sql)
+            Using cmd As SqlCommand = NewCommand(sql, prms)
                 Using da As New SqlDataAdapter(cmd)
                     Dim cnt As Integer = da.Fill(ds, nm)
+                    cmd.Parameters.Clear()
                     If Not ds.Tables.Contains(nm) Then ds.Tables.Add(nm)
                     If cnt = 0 Then Return Com01Def.Com01Err.Inv
                 End Using
@@ -249,7 +255,12 @@ Public Class Com01
     ''' <summary>更新系 SQL を実行する</summary>
     ''' <param name="affected">影響を受けた行数</param>
     ''' <returns>Ok、LockErr、PrKeyErr、負数=異常</returns>
-    Public Function RunSql(ByVal sql As String, Optional ByRef affected As Integer = 0) As Com01Def.Com01Err
+    Public Function RunSql(ByVal sql As String) As Com01Def.Com01Err
+        Return RunSql(sql, 0)
+    End Function
+
+    ''' <summary>更新系 SQL を実行する。値は prms（@名前）で渡す。</summary>
+    Public Function RunSql(ByVal sql As String, ByRef affected As Integer, ParamArray prms() As SqlParameter) As Com01Def.Com01Err
         m_errMsg = ""
         affected = 0
         If sql Is Nothing OrElse sql.Trim = "" Then
@@ -258,8 +269,9 @@ Public Class Com01
         End If
         Try
             If Open() <> Com01Def.Com01Err.Ok Then Return Com01Def.Com01Err.Err
-            Using cmd As SqlCommand = NewCommand(sql)
+            Using cmd As SqlCommand = NewCommand(sql, prms)
                 affected = cmd.ExecuteNonQuery()
+                cmd.Parameters.Clear()
             End Using
             Return Com01Def.Com01Err.Ok
         Catch ex As SqlException
@@ -396,9 +408,15 @@ Public Class Com01
         End Try
     End Function
 
-    Private Function NewCommand(ByVal sql As String) As SqlCommand
+    Private Function NewCommand(ByVal sql As String, Optional ByVal prms() As SqlParameter = Nothing) As SqlCommand
         Dim cmd As SqlCommand = m_cnn.CreateCommand()
         cmd.CommandText = sql
+        If prms IsNot Nothing Then
+            For Each prm As SqlParameter In prms
+                If prm.Value Is Nothing Then prm.Value = DBNull.Value
+                cmd.Parameters.Add(prm)
+            Next
+        End If
         cmd.CommandTimeout = Com01Def.C_sqlTimeout
         If m_trn IsNot Nothing Then cmd.Transaction = m_trn
         Return cmd

@@ -50,7 +50,7 @@ Partial Public Class CLS_M32_Toksk
             End If
 
             '外国F１区分が"日本"なら通貨コードを"JPY"にする
-            If PI_Struct.GAIKOKU_FL = FKDef.genmGaikokuFl.Jp Then
+            If PI_Struct.GAIKOKU_FL = FKDef.genmGaikokuFl.Uti Then
                 ' This runs before the currency check, so a domestic customer never fails it,
                 ' whatever TUKA_CD was entered.
                 PI_Struct.TUKA_CD = "JPY"

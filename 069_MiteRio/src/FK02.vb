@@ -16,6 +16,9 @@ Partial Public Module FK02
     ' モジュール名
     Private Const C_MODULE_NAME As String = "MDL_FK02"
 
+    ' 正常終了（戻り値）
+    Public Const C_OK As Integer = 0
+
     ''' <summary>
     ''' Set at the start of each search and passed to the record fill, so it always reflects the
     ''' most recent search.

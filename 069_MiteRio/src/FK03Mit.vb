@@ -483,9 +483,9 @@ Public Module FK03Mit
 
                 '   WHERE
                 sbSql.AppendLine("WHERE ")
-                ' The log branch returns only rows flagged LogDel. The enum is concatenated as its
+                ' The log branch returns only rows flagged Delete. The enum is concatenated as its
                 ' numeric value.
-                If intKi <> 0 Then sbSql.AppendLine(" HD.LOG_FL = " & genmLogKbn.LogDel & " AND ")
+                If intKi <> 0 Then sbSql.AppendLine(" HD.LOG_FL = " & genmLogKbn.Delete & " AND ")
                 If m_JokenFK03Mit.IsNeedBdJoin Then
                     ' Whenever the detail table is joined, detail rows with these DENKU_CD values
                     ' never make a header match.
@@ -537,7 +537,7 @@ Public Module FK03Mit
                     Dim strWhere As String = ""
                     If m_JokenFK03Mit.MIT_STATE_kari Then
                         If strWhere <> "" Then strWhere &= ", "
-                        strWhere &= genmMitState.Kari
+                        strWhere &= genmMitState.KariMitumori
                     End If
                     If m_JokenFK03Mit.MIT_STATE_mit Then
                         If strWhere <> "" Then strWhere &= ", "
@@ -545,7 +545,7 @@ Public Module FK03Mit
                     End If
                     If m_JokenFK03Mit.MIT_STATE_sit Then
                         If strWhere <> "" Then strWhere &= ", "
-                        strWhere &= genmMitState.Siten
+                        strWhere &= genmMitState.Sittyu
                     End If
                     sbSql.AppendLine(" HD.MIT_STATE IN (" & strWhere & ") AND ")
                 End If

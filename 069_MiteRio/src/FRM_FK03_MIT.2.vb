@@ -134,12 +134,12 @@ Partial Public Class FRM_FK03_MIT
                 .AutoGenerateColumns = False
                 .DataAutoCellTypes = False
                 .DataAutoSizeColumns = False
-                ' The column count is the value of the end_of_colIdx_FK03Mit marker, so the marker
+                ' The column count is the value of the ListEnd marker, so the marker
                 ' must stay the last member and is not itself a column.
-                .ColumnCount = CInt(FK03Mit.colIdx_FK03Mit.end_of_colIdx_FK03Mit)
+                .ColumnCount = CInt(FK03Mit.colIdx_FK03Mit.ListEnd)
 
                 Dim i As Integer = 0
-                For i = 0 To CInt(FK03Mit.colIdx_FK03Mit.end_of_colIdx_FK03Mit) - 1
+                For i = 0 To CInt(FK03Mit.colIdx_FK03Mit.ListEnd) - 1
                     ' Each grid column binds to the data column named after its colIdx_FK03Mit
                     ' member, so result column names must match those enum names exactly.
                     .Columns(i).DataField = CType(i, FK03Mit.colIdx_FK03Mit).ToString
@@ -178,25 +178,25 @@ Partial Public Class FRM_FK03_MIT
                 Call InitJoken()
 
                 'ログデータを含むか含まないか
-                If .m_InitialCond.Default_LogData = FK03Mit.genmFK03Mit_LogData.Declude Then
+                If .m_InitialCond.Default_LogData = FK03Mit.genmFK03MitInitialCond_LogData.Declude Then
                     .lblLogData_Title.Visible = False
                     With .pnlLogData
                         .Enabled = False
                         .Visible = False
                     End With
-                    ' The LogVer_Kenmei column is shown only when log data can be included.
-                    .spd1_Main.Columns(CInt(FK03Mit.colIdx_FK03Mit.LogVer_Kenmei)).Visible = False
+                    ' The LOG_FL column is shown only when log data can be included.
+                    .spd1_Main.Columns(CInt(FK03Mit.colIdx_FK03Mit.LOG_FL)).Visible = False
                 Else
                     .lblLogData_Title.Visible = True
                     With .pnlLogData
                         .Enabled = True
                         .Visible = True
                     End With
-                    .spd1_Main.Columns(CInt(FK03Mit.colIdx_FK03Mit.LogVer_Kenmei)).Visible = True
+                    .spd1_Main.Columns(CInt(FK03Mit.colIdx_FK03Mit.LOG_FL)).Visible = True
                 End If
 
                 '状態が割当の場合は割当を選択
-                If (.m_InitialCond.Default_MitState And FK03Mit.genmFK03Mit_MitState.Sit) = FK03Mit.genmFK03Mit_MitState.Sit Then
+                If (.m_InitialCond.Default_MitState And FK03Mit.genmFK03MitStateBit.Sit) = FK03Mit.genmFK03MitStateBit.Sit Then
                     .ChangeEnabled_MitState(False)
                 End If
 

@@ -74,7 +74,7 @@ Partial Public Class FRM_FK03_MIT
 	Private Sub FRM_FK03_JYU_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 		Select Case e.CloseReason
 			Case CloseReason.None, CloseReason.UserClosing, CloseReason.ApplicationExitCall
-				If Not m_SansyoInfo.LetFormClose Then
+				If Not FK03Mit.m_SansyoInfo.LetFormClose Then
 					' Records the picked row before hiding: the first selection's row when
 					' multi-select is on, otherwise the active row, and -1 when nothing is picked.
 					With Me.spd1_Main
