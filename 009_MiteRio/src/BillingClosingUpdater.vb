@@ -139,9 +139,9 @@ Module BillingClosingUpdater
                (g_Toksk.CHUKET_KAISYU_CD = g_TokskOld.CHUKET_KAISYU_CD) AndAlso _
                (g_Toksk.HONKET_MD = g_TokskOld.HONKET_MD) AndAlso _
                (g_Toksk.HONKET_KAISYU_CD = g_TokskOld.HONKET_KAISYU_CD) Then
-                g_Toksk.KousinSiji = MasterDefinitions.defKousin.Skip
+                g_Toksk.KousinSiji = MstDef.defKousin.Skip
             Else
-                g_Toksk.KousinSiji = MasterDefinitions.defKousin.Upd
+                g_Toksk.KousinSiji = MstDef.defKousin.Upd
             End If
 
             ' Step 0 is the read phase and step 1 the update phase. Each ShowProgress call passes
@@ -239,7 +239,7 @@ Module BillingClosingUpdater
 
             ' Sales, receipts and collection schedules are processed even when the master is Skip.
             ' Only the master write depends on this.
-            If g_Toksk.KousinSiji = MasterDefinitions.defKousin.Upd Then
+            If g_Toksk.KousinSiji = MstDef.defKousin.Upd Then
 
                 ' If this fails, the Finally also rolls back the sales and receipt updates already
                 ' made.

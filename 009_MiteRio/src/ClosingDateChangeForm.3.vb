@@ -98,7 +98,7 @@ Partial Public Class ClosingDateChangeForm
                     FK02.gusrFK02_SirskCdTop = strTempCd
 
                     If FK02.FK02_Search_Sihsk(Me.txtTargetCd.Text, True, FK02.FK02Siyokbn.SiyoAll, m_sKnskInitJigyouCd, 0, 0) = 0 Then
-                        If GetSirskStruct(FK02.gusrFK02_Sihsk.SIRSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                        If GetSirskStruct(FK02.gusrFK02_Sihsk.SIRSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
                             With g_Sirsk
                                 Me.txtTargetCd.Text = .CD
                                 ' Modified is reset so the Validating handler does not look up the
@@ -131,7 +131,7 @@ Partial Public Class ClosingDateChangeForm
                         ' Reached only when the box is empty after validation, either because
                         ' nothing was typed or because the typed code was not found.
                         If FK02.FK02_Search_Sihsk(Me.txtTargetCd.Text, True, FK02.FK02Siyokbn.SiyoAll, m_sKnskInitJigyouCd, 0, 0) = 0 Then
-                            If GetSirskStruct(FK02.gusrFK02_Sihsk.SIRSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                            If GetSirskStruct(FK02.gusrFK02_Sihsk.SIRSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
                                 With g_Sirsk
                                     Me.txtTargetCd.Text = .CD
                                     Me.txtTargetCd.Modified = False
@@ -164,7 +164,7 @@ Partial Public Class ClosingDateChangeForm
                     FK02.gusrFK02_TokskCdTop = strTempCd
 
                     If FK02.FK02_Search_Seqsk(Me.txtTargetCd.Text, True, FK02.FK02Siyokbn.SiyoAll, m_sKnskInitJigyouCd, 0, 0) = 0 Then
-                        If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                        If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
                             With g_Toksk
                                 Me.txtTargetCd.Text = .CD
                                 Me.txtTargetCd.Modified = False
@@ -188,7 +188,7 @@ Partial Public Class ClosingDateChangeForm
                         FK02.gusrFK02_TokskCdTop = strTempCd
 
                         If FK02.FK02_Search_Seqsk(Me.txtTargetCd.Text, True, FK02.FK02Siyokbn.SiyoAll, m_sKnskInitJigyouCd, 0, 0) = 0 Then
-                            If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                            If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
                                 With g_Toksk
                                     Me.txtTargetCd.Text = .CD
                                     Me.txtTargetCd.Modified = False
@@ -233,7 +233,7 @@ Partial Public Class ClosingDateChangeForm
 
             If g_Target.MstType = MstType.Sihsk Then
                 '支払先マスタ存在チェック
-                If GetSirskStruct(Me.txtTargetCd.Text, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                If GetSirskStruct(Me.txtTargetCd.Text, MstDef.defFindSiyoKbn.All) = 0 Then
                     With g_Sirsk
                         Me.txtTargetCd.Text = .CD
                         Me.lblTargetRm.Text = .RM
@@ -247,7 +247,7 @@ Partial Public Class ClosingDateChangeForm
 
             Else
                 '請求先マスタ存在チェック
-                If GetTokskStruct(Me.txtTargetCd.Text, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                If GetTokskStruct(Me.txtTargetCd.Text, MstDef.defFindSiyoKbn.All) = 0 Then
                     With g_Toksk
                         Me.txtTargetCd.Text = .CD
                         Me.lblTargetRm.Text = .RM

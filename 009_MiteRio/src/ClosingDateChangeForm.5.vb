@@ -100,7 +100,7 @@ Partial Public Class ClosingDateChangeForm
             If MDL_Main.g_Target.MstType = MDL_Main.MstType.Sihsk Then
 
                 '支払先マスタ存在チェック
-                VI_RtnCd = GetSirskStruct(txtTargetCd.Text, MasterDefinitions.defFindSiyoKbn.All)
+                VI_RtnCd = GetSirskStruct(txtTargetCd.Text, MstDef.defFindSiyoKbn.All)
                 If VI_RtnCd <> 0 Then
                     PO_FocusCtl = Me.txtTargetCd
                     ' Only code 15 gets a message here. Other nonzero codes leave PO_ErrMsg empty,
@@ -141,7 +141,7 @@ Partial Public Class ClosingDateChangeForm
             Else
 
                 '請求先マスタ存在チェック
-                VI_RtnCd = GetTokskStruct(txtTargetCd.Text, MasterDefinitions.defFindSiyoKbn.All)
+                VI_RtnCd = GetTokskStruct(txtTargetCd.Text, MstDef.defFindSiyoKbn.All)
                 If VI_RtnCd <> 0 Then
                     PO_FocusCtl = Me.txtTargetCd
                     If VI_RtnCd = 15 Then PO_ErrMsg = "入力された請求先コードは存在しません。"
@@ -191,7 +191,7 @@ Partial Public Class ClosingDateChangeForm
     ''' <param name="PI_TokskCd">請求先コード</param>
     ''' <param name="PI_FindSiyoKbn">使用区分</param>
     ''' <returns>0=正常、15=存在しない</returns>
-    Private Function GetTokskStruct(ByVal PI_TokskCd As String, Optional ByVal PI_FindSiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.All) As Integer
+    Private Function GetTokskStruct(ByVal PI_TokskCd As String, Optional ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.All) As Integer
 
         ' -255 stays for any failure other than "not found" (15), including an exception.
         GetTokskStruct = -255
@@ -308,7 +308,7 @@ Partial Public Class ClosingDateChangeForm
     ''' <param name="PI_SirskCd">支払先コード</param>
     ''' <param name="PI_FindSiyoKbn">使用区分</param>
     ''' <returns>0=正常、15=存在しない</returns>
-    Private Function GetSirskStruct(ByVal PI_SirskCd As String, Optional ByVal PI_FindSiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.All) As Integer
+    Private Function GetSirskStruct(ByVal PI_SirskCd As String, Optional ByVal PI_FindSiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.All) As Integer
 
         ' -255 stays for any failure other than "not found" (15), including an exception.
         GetSirskStruct = -255

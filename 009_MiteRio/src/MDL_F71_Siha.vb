@@ -90,11 +90,11 @@ Module MDL_F71_Siha
                g_Sirsk.KAISYU_CD3 = g_SirskOld.KAISYU_CD3 Then
 
                 'Ｍ締日が未変更の時、支払先マスタは更新しない
-                g_Sirsk.KousinSiji = MasterDefinitions.defKousin.Skip
+                g_Sirsk.KousinSiji = MstDef.defKousin.Skip
             Else
                 ' Only the three closing days and collection codes are compared. A change that
                 ' touches only the collection names leaves the master marked Skip.
-                g_Sirsk.KousinSiji = MasterDefinitions.defKousin.Upd
+                g_Sirsk.KousinSiji = MstDef.defKousin.Upd
             End If
 
             m_frmSyori = New FRM_COM09_001(PI_OwnerForm, True, New String() {"対象データ読み込み", "対象データ更新"})
@@ -181,7 +181,7 @@ Module MDL_F71_Siha
                                         , 100 _
                                         )
             '支払先マスタ更新
-            If g_Sirsk.KousinSiji = MasterDefinitions.defKousin.Upd Then
+            If g_Sirsk.KousinSiji = MstDef.defKousin.Upd Then
                 ' The master is updated last, inside the same transaction. Once this point is
                 ' reached there is no cancel check left, so an unchanged master is never left
                 ' behind by a cancel.

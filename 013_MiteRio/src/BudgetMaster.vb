@@ -72,7 +72,7 @@ Public Class BudgetMaster
         Dim UpdatedAt As String
         Dim INPMAN As String
         Dim CNTER As Integer
-        Dim KousinSiji As MasterDefinitions.defKousin
+        Dim KousinSiji As MstDef.defKousin
         Public Sub Initialize()
             SETL_YMD = ""
             Code = ""
@@ -92,7 +92,7 @@ Public Class BudgetMaster
             UpdatedAt = ""
             INPMAN = ""
             CNTER = -1
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 

@@ -951,9 +951,9 @@ Public Class CompanyEditForm
 
             typData.Initialize()
             If lblMode.Text = "新規" Then
-                typData.KousinSiji = MasterDefinitions.defKousin.Add
+                typData.KousinSiji = MstDef.defKousin.Add
             Else
-                typData.KousinSiji = MasterDefinitions.defKousin.Upd
+                typData.KousinSiji = MstDef.defKousin.Upd
             End If
             ' The code is written untrimmed, unlike the other fields.
             typData.CD = txtCd.Text
@@ -1037,17 +1037,17 @@ Public Class CompanyEditForm
                 ' Any nonzero return exits with the preset -255, which makes Finally roll
                 ' back.
                 Select Case typData.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ret = m_clsKaisya.FncDelete(typData.CD, False, PO_ErrMsg)
                         If ret <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Add
+                    Case MstDef.defKousin.Add
                         ret = m_clsKaisya.FncInsert(typData, False, PO_ErrMsg)
                         If ret <> 0 Then
                             Exit Function
                         End If
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         ret = m_clsKaisya.FncUpdate(typData, False, PO_ErrMsg)
                         If ret <> 0 Then
                             Exit Function

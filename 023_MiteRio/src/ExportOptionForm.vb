@@ -19,8 +19,8 @@ Public Class ExportOptionForm
         Try
 
             'Excelの実在を確認してから初期値を設定する
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
-            ' GetTypeFromProgID returns Nothing when Excel is not registered. In that case only
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
+            ' Type.GetType returns Nothing when the Excel class cannot be found. In that case only
             ' the text export is offered.
             If m_ExcelType Is Nothing Then
                 btnExcel.Enabled = False
@@ -86,9 +86,9 @@ Public Class ExportOptionForm
             End If
 
             If CType(sender, Button).Name = "btnExcel" Then
-                frmOutListSel = New MasterOutputForm(MasterDefinitions.defMstOutListType.Excel, "操作ログ")
+                frmOutListSel = New MasterOutputForm(MstDef.defMstOutListType.Excel, "操作ログ")
             Else
-                frmOutListSel = New MasterOutputForm(MasterDefinitions.defMstOutListType.Text, "操作ログ")
+                frmOutListSel = New MasterOutputForm(MstDef.defMstOutListType.Text, "操作ログ")
             End If
 
             CreateKoumokuList(frmOutListSel.m_List)
@@ -162,86 +162,86 @@ Public Class ExportOptionForm
     ''' The order here is the column order offered to the user. Each SqlColNm must match a column of
     ''' the log table, or the lookups in the writers fail.
     ''' </summary>
-    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MasterDefinitions.gtypMstListKoumoku))
+    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
 
-        Dim KoumokuInfo As New MasterDefinitions.gtypMstListKoumoku
+        Dim KoumokuInfo As New MstDef.gtypMstListKoumoku
         With PO_KoumokuList
             .Clear()
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "操作日時"
             KoumokuInfo.SqlColNm = "OPE_DATE"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "ﾛｸﾞｲﾝ担当者ｺｰﾄﾞ"
             KoumokuInfo.SqlColNm = "TAN_CD"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "担当者名"
             KoumokuInfo.SqlColNm = "TAN_RM"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "メニュー名"
             KoumokuInfo.SqlColNm = "MENU_NM"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "操作区分"
             KoumokuInfo.SqlColNm = "OPE_KBN"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "内容"
             KoumokuInfo.SqlColNm = "OPE_DETAIL"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "クライアント名"
             KoumokuInfo.SqlColNm = "CLIENT_NAME"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "コンピュータ名"
             KoumokuInfo.SqlColNm = "COMPUTER_NAME"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "ﾛｸﾞｲﾝ会社ｺｰﾄﾞ"
             KoumokuInfo.SqlColNm = "KAISYA_CD"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "PG_ID"
             KoumokuInfo.SqlColNm = "PG_ID"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
             KoumokuInfo.Initialize()
             KoumokuInfo.JpnColNm = "ﾗｲｾﾝｽID"
             KoumokuInfo.SqlColNm = "TANID"
-            KoumokuInfo.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            KoumokuInfo.XlsDataType = MstDef.defMstListExcelFormat.xlText
             KoumokuInfo.checked = False
             .Add(KoumokuInfo)
 
@@ -253,7 +253,7 @@ Public Class ExportOptionForm
     ''' tab-joined XlsDataType values and tab-joined decimal digits. The data file has a tab-joined
     ''' header, then one line per row.
     ''' </summary>
-    Private Function MakeExcelWkTxt(ByRef PI_DT As DataTable, ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), ByRef PI_FmtTxtFileNm As String, ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeExcelWkTxt(ByRef PI_DT As DataTable, ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FmtTxtFileNm As String, ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
         Dim strOutMsg As String = ""
         Dim DT As DataTable = Nothing
         ' The result stays -255 on every early exit (no data, cancel, error). Only a full run
@@ -268,7 +268,7 @@ Public Class ExportOptionForm
             SetJoken()
 
             ' Emptiness is judged by the grid's row count, not by the table passed in.
-            If FRM_C16_001.spdBody.ActiveSheet.RowCount = 0 Then
+            If CType(Me.Owner, OperationLogForm).spdBody.ActiveSheet.RowCount = 0 Then
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Function
             End If
@@ -343,7 +343,7 @@ Public Class ExportOptionForm
                             ' Only xlGeneral columns with a FormatStr are formatted. A null there
                             ' prints as Format(0, ...), so with "#,##0" it comes out as "0", not
                             ' blank.
-                            If PI_OutList(i).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(i).FormatStr <> "" Then
+                            If PI_OutList(i).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(i).FormatStr <> "" Then
                                 If Not .Rows(j).IsNull(strCol) Then
                                     strData = strData & Format(.Rows(j).Item(strCol), PI_OutList(i).FormatStr)
                                 Else
@@ -403,7 +403,7 @@ Public Class ExportOptionForm
         End Try
     End Function
 
-    Private Function MakeTxt(ByRef PI_DT As DataTable, ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PI_ColTitle As Boolean, ByRef PI_Kugiri As String, ByRef PI_Kakomi As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeTxt(ByRef PI_DT As DataTable, ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PI_ColTitle As Boolean, ByRef PI_Kugiri As String, ByRef PI_Kakomi As String, ByRef PO_ErrMsg As String) As Integer
         Dim strOutMsg As String = ""
         Dim DT As DataTable = Nothing
         MakeTxt = -255
@@ -415,7 +415,7 @@ Public Class ExportOptionForm
 
             SetJoken()
 
-            If FRM_C16_001.spdBody.ActiveSheet.RowCount = 0 Then
+            If CType(Me.Owner, OperationLogForm).spdBody.ActiveSheet.RowCount = 0 Then
                 PO_ErrMsg = "出力するデータがありません"
                 Exit Function
             End If
@@ -459,7 +459,7 @@ Public Class ExportOptionForm
                             strJpn = PI_OutList(i).JpnColNm
                             ' Unlike the Excel path, xlGeneral values are formatted even when
                             ' FormatStr is empty. They are never wrapped in PI_Kakomi.
-                            If PI_OutList(i).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral Then
+                            If PI_OutList(i).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral Then
                                 If Not .Rows(j).IsNull(strCol) Then
                                     strData = strData & Format(.Rows(j).Item(strCol), PI_OutList(i).FormatStr)
                                 Else

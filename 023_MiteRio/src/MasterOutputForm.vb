@@ -57,7 +57,7 @@ Public Class MasterOutputForm
 
         ' Only the directory of the stored path is kept. The file name always comes from the
         ' master name, e.g. directory C:\out and master " 商品 " give C:\out\商品リスト.txt.
-        If m_ListType = defMstOutListType.xlsxMstList Then
+        If m_ListType = defMstOutListType.Excel Then
             m_FilePath = XlsDirPath & "\" & Trim(PI_MasterNm) & "リスト" & ".xlsx"
         Else
             m_FilePath = XlsDirPath & "\" & Trim(PI_MasterNm) & "リスト" & ".txt"
@@ -78,7 +78,7 @@ Public Class MasterOutputForm
             End If
 
             lstKoumoku.Dock = DockStyle.Fill
-            If m_ListType = defMstOutListType.xlsxMstList Then
+            If m_ListType = defMstOutListType.Excel Then
                 pnlText.Visible = False
             Else
                 pnlText.Visible = True
@@ -89,7 +89,7 @@ Public Class MasterOutputForm
                 lstKoumoku.Items.Add(m_List(intCnt).JpnColNm, True)
             Next intCnt
 
-            If m_ListType = defMstOutListType.xlsxMstList Then
+            If m_ListType = defMstOutListType.Excel Then
                 ' Me.Name is set to "FRM_FK09_001" in the designer, so that is the section read
                 ' here. Both branches read the same key.
                 iRet = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SheetName", strSheetNm)
@@ -97,7 +97,7 @@ Public Class MasterOutputForm
                 iRet = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "SheetName", strSheetNm)
             End If
 
-            If iRet = 0 Then
+            If iRet = 0 And strSheetNm <> "" Then
                 txtFileNm.Text = strSheetNm
             Else
                 txtFileNm.Text = m_FilePath
@@ -222,7 +222,7 @@ Public Class MasterOutputForm
         ' Items in lstKoumoku were added in m_List order, so e.Index addresses the same entry in
         ' m_List. ItemCheck is raised before the check state changes, which is why NewValue is
         ' read rather than the list's state.
-        Dim typwk As MasterDefinitions.gtypMstListKoumoku = m_List(e.Index)
+        Dim typwk As MstDef.gtypMstListKoumoku = m_List(e.Index)
 
         If e.NewValue = CheckState.Checked Then
             typwk.checked = True
@@ -281,7 +281,7 @@ Public Class MasterOutputForm
                 xlsDialog.FileName = m_MasterNm & "リスト"
                 xlsDialog.InitialDirectory = gstrMyTmpDirNm
             End If
-            If m_ListType = defMstOutListType.xlsxMstList Then
+            If m_ListType = defMstOutListType.Excel Then
                 xlsDialog.Filter = "エクセルファイル(*.xlsx)|*.xlsx|すべてのファイル(*.*)|*.*"
             Else
                 xlsDialog.Filter = "テキストファイル(*.txt)|*.txt|CSVファイル(*.csv|*.csv|すべてのファイル(*.*)|*.*"

@@ -478,8 +478,8 @@ Public Class OperationLogForm
             Console.WriteLine(txtOpeYmdFr.Text)
             Console.WriteLine(txtOpeYmdFr.Value)
 
-            Dim dateOpeFr As Date = Com06_ToDate(txtOpeYmdFr.Text, False)
-            Dim dateOpeTo As Date = Com06_ToDate(txtOpeYmdTo.Text, False)
+            Dim dateOpeFr As Date = Com06_ToDate(txtOpeYmdFr.Text, DATESTR_TYPE.ALL)
+            Dim dateOpeTo As Date = Com06_ToDate(txtOpeYmdTo.Text, DATESTR_TYPE.ALL)
             Dim intDayFromTo As Integer
 
             '両方未入力なら7

@@ -716,17 +716,17 @@ Public Class SupplierHistoryForm
             ' column and whether the after column is shown. For a change, Main holds the before
             ' image and Sub holds the after image.
             Select Case CInt(drMain("LOG_FL"))
-                Case MasterDefs.defLogFl.Add
+                Case MstDef.defLogFl.Add
                     lblLogFl.Text = "新規"
                     lblLogFl.ForeColor = Color.Blue
                     spd1_Sheet1.Columns(COL_SUB).Visible = False
                     spd1_Sheet1.Columns(COL_MAIN).Label = "新規登録"
-                Case MasterDefs.defLogFl.UpdBefore
+                Case MstDef.defLogFl.UpdBefore
                     lblLogFl.Text = "変更"
                     lblLogFl.ForeColor = Color.Green
                     spd1_Sheet1.Columns(COL_SUB).Visible = True
                     spd1_Sheet1.Columns(COL_MAIN).Label = "変更前"
-                Case MasterDefs.defLogFl.Del
+                Case MstDef.defLogFl.Del
                     lblLogFl.Text = "削除"
                     lblLogFl.ForeColor = Color.Red
                     spd1_Sheet1.Columns(COL_SUB).Visible = False
@@ -756,8 +756,8 @@ Public Class SupplierHistoryForm
             If m_rowIdx <> 0 Then
                 If lblLogFl.Text = "変更" Or lblLogFl.Text = "削除" Then
                     drMainBefore = m_dtMain.Rows(m_rowIdx - 1)
-                    Select Case CType(drMainBefore("LOG_FL"), MasterDefs.defLogFl)
-                        Case MasterDefs.defLogFl.UpdBefore
+                    Select Case CType(drMainBefore("LOG_FL"), MstDef.defLogFl)
+                        Case MstDef.defLogFl.UpdBefore
                             Dim dr() As DataRow = m_dtSub.Select("CNTER = " & CInt(drMainBefore("NEW_CNTER")))
                             If dr.Length > 0 Then
                                 drMainBefore = dr(0)
@@ -831,7 +831,7 @@ Public Class SupplierHistoryForm
             ' For a change, the user and time come from the after-image row. For an addition or
             ' deletion they come from the Main row. The time uses invariant format info, so the
             ' "/" and ":" separators do not depend on the regional settings.
-            If CInt(drMain("LOG_FL")) = MasterDefs.defLogFl.UpdBefore Then
+            If CInt(drMain("LOG_FL")) = MstDef.defLogFl.UpdBefore Then
                 lblInpman.Text = drNew("INP_NM").ToString
                 txtUpdTime.Text = CDate(drNew("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             Else

@@ -20,7 +20,7 @@ Module MDL_M50_001
         Public MNT_YMD As String    '更新日
         Public INPMAN As String    '登録者
         Public CNTER As Integer     '端末ID
-        Public KousinSiji As MasterDefinitions.defKousin
+        Public KousinSiji As MstDef.defKousin
 
         Public Sub Initialize()
             SOUKO_CD = ""
@@ -36,7 +36,7 @@ Module MDL_M50_001
             ' -1 marks a value not read from the database. Rows that are read get the stored value
             ' or 0.
             CNTER = -1
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 

@@ -12,8 +12,8 @@ Module MDL_M50_Main
     ''' </summary>
     Private m_mutex As Mutex                                '多重起動チェック
     Public m_clsSouko As CLS_M50_Souko                      'M50_SOUKO用CLS
-    Public m_listSoukoKbn As New List(Of MasterDefinitions.gtypValList) '倉庫種類一覧リスト
-    Public m_listSiyoKbn As New List(Of MasterDefinitions.gtypValList)  '使用区分一覧リスト
+    Public m_listSoukoKbn As New List(Of MstDef.gtypValList) '倉庫種類一覧リスト
+    Public m_listSiyoKbn As New List(Of MstDef.gtypValList)  '使用区分一覧リスト
 
     Public m_kengenHyj As Boolean                             '権限(表示)
     Public m_kengenAdd As Boolean                             '権限(追加)

@@ -296,10 +296,10 @@ Partial Public Class WarehouseMasterForm
                 '倉庫区分
                 Dim cd As String = CStr(1)               '*初期値入れる
                 .SetValue(rowIdx, 18, cd)
-                .SetValue(rowIdx, 19, MasterDefinitions.GetValListNm(m_listSoukoKbn, cd))
+                .SetValue(rowIdx, 19, MstDef.GetValListNm(m_listSoukoKbn, cd))
                 cd = CStr(1)                '*初期値入れる
                 .Cells(rowIdx, 20).Text = cd
-                .Cells(rowIdx, 21).Text = MasterDefinitions.GetValListNm(m_listSiyoKbn, cd)
+                .Cells(rowIdx, 21).Text = MstDef.GetValListNm(m_listSiyoKbn, cd)
                 '更新回数
                 .Cells(rowIdx, 25).Text = "0"
 

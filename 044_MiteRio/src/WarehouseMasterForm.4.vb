@@ -31,7 +31,7 @@ Partial Public Class WarehouseMasterForm
         Dim RtnMsg As String = ""
 
         Dim i As Integer
-        Dim cboList As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim cboList As List(Of MstDef.gtypValList) = Nothing
 
         Try
             m_curCol = PI_Col
@@ -587,9 +587,9 @@ Partial Public Class WarehouseMasterForm
                         .Cells(i, 18).Text = m_soukoData(i).SOUKO_KBN
                         ' Column 18 keeps the raw class value and column 19 its name from
                         ' m_listSoukoKbn; columns 20 and 21 pair the same way for use class.
-                        .Cells(i, 19).Text = MasterDefinitions.GetValListNm(m_listSoukoKbn, m_soukoData(i).SOUKO_KBN)
+                        .Cells(i, 19).Text = MstDef.GetValListNm(m_listSoukoKbn, m_soukoData(i).SOUKO_KBN)
                         .Cells(i, 20).Text = m_soukoData(i).SIYO_KBN
-                        .Cells(i, 21).Text = MasterDefinitions.GetValListNm(m_listSiyoKbn, m_soukoData(i).SIYO_KBN)
+                        .Cells(i, 21).Text = MstDef.GetValListNm(m_listSiyoKbn, m_soukoData(i).SIYO_KBN)
                         .Cells(i, 22).Text = m_soukoData(i).TRK_YMD
                         .Cells(i, 23).Text = m_soukoData(i).MNT_YMD
                         .Cells(i, 24).Text = m_soukoData(i).INPMAN

@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports MasterDefinitions.defMstListExcelFormat
+Imports MstDef.defMstListExcelFormat
 
 Partial Public Class WarehouseMasterForm
   Inherits FRM_COM01_001
@@ -149,9 +149,9 @@ Partial Public Class WarehouseMasterForm
   Private Sub MakeSentakuList()
     ' These variables refer to the form's lists, so Clear and Add fill m_listSoukoKbn and
     ' m_listSiyoKbn themselves.
-    Dim lstSoukokbn As List(Of MasterDefinitions.gtypValList) = m_listSoukoKbn
-    Dim lstSiyokbn As List(Of MasterDefinitions.gtypValList) = m_listSiyoKbn
-    Dim itm As MasterDefinitions.gtypValList
+    Dim lstSoukokbn As List(Of MstDef.gtypValList) = m_listSoukoKbn
+    Dim lstSiyokbn As List(Of MstDef.gtypValList) = m_listSiyoKbn
+    Dim itm As MstDef.gtypValList
 
     ' The add order becomes the combo order, so 使用する (1) is listed before 使用しない (0).
     lstSoukokbn.Clear()
@@ -183,7 +183,7 @@ Partial Public Class WarehouseMasterForm
   ''' </summary>
   ''' <param name="PI_List"></param>
   ''' <param name="PO_Cbo"></param>
-  Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefinitions.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
+  Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
     ' Clearing first keeps repeated calls from duplicating items. An empty list leaves the combo
     ' empty.
     PO_Cbo.Items.Clear()
@@ -227,9 +227,9 @@ Partial Public Class WarehouseMasterForm
   ''' <summary>
   ''' 出力項目リスト作成"
   ''' </summary>
-  Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MasterDefinitions.gtypMstListKoumoku))
-    Dim listOther As List(Of MasterDefinitions.gtypMstListKoumoku) = PO_KoumokuList
-    Dim typOther As MasterDefinitions.gtypMstListKoumoku
+  Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
+    Dim listOther As List(Of MstDef.gtypMstListKoumoku) = PO_KoumokuList
+    Dim typOther As MstDef.gtypMstListKoumoku
 
 
     ' The caller's list is cleared and refilled. Its order sets the workbook column order, and
@@ -385,7 +385,7 @@ Partial Public Class WarehouseMasterForm
   ''' <param name="PI_FileNm">出力ファイル</param>
   ''' <param name="PO_ErrMsg">エラーメッセージ</param>
   ''' <returns>0=成功 0以外：失敗</returns>
-  Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
+  Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
     Dim cnt As Integer
     Dim ds As DataSet = Nothing
     Dim iRowPos As Integer
@@ -426,7 +426,7 @@ Partial Public Class WarehouseMasterForm
       For cColumn As Integer = 0 To PI_OutList.Count - 1
         sheet.Cells(iRowPos, cColumn + 1).Value = PI_OutList(cColumn).JpnColNm
         sheet.Column(cColumn + 1).Style.Font.Name = "Meiryo UI"
-        If PI_OutList(cColumn).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(cColumn).FormatStr <> "" Then
+        If PI_OutList(cColumn).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(cColumn).FormatStr <> "" Then
           sheet.Column(cColumn + 1).Style.Numberformat.Format = PI_OutList(cColumn).FormatStr
         Else
           ' Columns without a number format are set to text, so codes and phone numbers keep
@@ -446,7 +446,7 @@ Partial Public Class WarehouseMasterForm
           Dim strCsvCol As String = PI_OutList(cColumn).JpnColNm
           ' This test must match the one used for the column format at 413, so numeric cells land
           ' only in number-formatted columns. A null numeric value is written as 0.
-          If PI_OutList(cColumn).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(cColumn).FormatStr <> "" Then
+          If PI_OutList(cColumn).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(cColumn).FormatStr <> "" Then
             If Not row.IsNull(strSQLCol) Then
               sheet.Cells(iRowPos, cColumn + 1).Value = CDec(row(strSQLCol))
             Else

@@ -41,7 +41,7 @@ Partial Public Class WarehouseMasterForm
     'このフォームのモード
     Private m_mode As MyMode
     'リスト出力用項目配列
-    Private m_List As New List(Of MasterDefinitions.gtypMstListKoumoku)
+    Private m_List As New List(Of MstDef.gtypMstListKoumoku)
 
 #End Region
 

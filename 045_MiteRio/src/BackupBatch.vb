@@ -99,6 +99,7 @@ Module BackupBatch
             ' The new backup always goes to the unsuffixed name, and BatchCopy uses the same name.
             Com05_PathBuild(m_backupDir, m_backupFileNm, m_backupPath)
             If gcnnMain.BackupToDisc(m_backupPath, True) <> 0 Then
+                lc_ErrMsg = gcnnMain.ErrorMessage
                 Exit Try
             End If
 

@@ -461,7 +461,7 @@ Public Class DatabaseBackupForm
             End If
 
             ' The folder must already exist. On failure, the message comes from
-            ' CommonFileUtil.m_errCom05 and is shown by the Finally.
+            ' Com05.m_errCom05 and is shown by the Finally.
             If Com05.Com05_CheckFolderExist(txtDir.Text, False) <> 0 Then
                 Me.ActiveControl = txtDir
                 strErrMsg = Com05.m_errCom05
@@ -589,7 +589,7 @@ Public Class DatabaseBackupForm
             Com05.Com05_PathBuild(txtDir.Text, m_backupFileNm, m_backupPath)
 
             ''バックアップ作成
-            If FK01.gcnnMain.BackupToDisc(m_backupPath, True) <> DatabaseOperationResults.Success Then
+            If FK01.gcnnMain.BackupToDisc(m_backupPath, True) <> Com01Def.Com01Err.Ok Then
                 strErrMsg = FK01.gcnnMain.ErrorMessage
                 Exit Sub
             End If

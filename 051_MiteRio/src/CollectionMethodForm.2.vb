@@ -604,10 +604,10 @@ Partial Public Class CollectionMethodForm
                 .Cells(intInertRowIdx, 5).Value = 99  '回収日
                 Dim strDefualt As String = CStr(0)        '配分方法
                 .Cells(intInertRowIdx, 6).Text = strDefualt
-                .Cells(intInertRowIdx, 7).Text = MasterDefinitions.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
+                .Cells(intInertRowIdx, 7).Text = MstDef.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
                 strDefualt = CStr(0)        '配分方法
                 .Cells(intInertRowIdx, 8).Text = strDefualt
-                .Cells(intInertRowIdx, 9).Text = MasterDefinitions.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
+                .Cells(intInertRowIdx, 9).Text = MstDef.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
 
                 .Cells(intInertRowIdx, 10).Value = 0           '配分基準額
                 .Cells(intInertRowIdx, 11).Value = 0           '配分率
@@ -616,7 +616,7 @@ Partial Public Class CollectionMethodForm
                 .Cells(intInertRowIdx, 14).Value = 0   '回収日
                 strDefualt = CStr(0)        '配分方法
                 .Cells(intInertRowIdx, 15).Text = strDefualt
-                .Cells(intInertRowIdx, 16).Text = MasterDefinitions.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
+                .Cells(intInertRowIdx, 16).Text = MstDef.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
 
                 ' Runs last, on the fully filled row. A negative result leaves the return value at
                 ' -255.

@@ -85,7 +85,7 @@ Partial Public Class CollectionMethodForm
 
         Dim L_WK_MSG As String = ""
         Dim L_WK_IDX As Integer
-        Dim L_WK_LIST As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim L_WK_LIST As List(Of MstDef.gtypValList) = Nothing
 
         Try
 
@@ -530,15 +530,15 @@ Partial Public Class CollectionMethodForm
                         .Cells(L_i, 8).Text = m_kaisyuData(L_i).KAISYU_SYU_FL_1
                         ' Code and display name are kept in adjacent columns. The name comes from
                         ' the value list for that code.
-                        .Cells(L_i, 9).Text = MasterDefinitions.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(L_i).KAISYU_SYU_FL_1)
+                        .Cells(L_i, 9).Text = MstDef.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(L_i).KAISYU_SYU_FL_1)
                         .Cells(L_i, 10).Text = m_kaisyuData(L_i).HAIBUN_HOU_FL
-                        .Cells(L_i, 11).Text = MasterDefinitions.GetValListNm(MDL_M23_Main.m_listHaibunHouFl, m_kaisyuData(L_i).HAIBUN_HOU_FL)
+                        .Cells(L_i, 11).Text = MstDef.GetValListNm(MDL_M23_Main.m_listHaibunHouFl, m_kaisyuData(L_i).HAIBUN_HOU_FL)
                         .Cells(L_i, 13).Value = m_kaisyuData(L_i).HAIBUN_RITU
                         .Cells(L_i, 12).Value = m_kaisyuData(L_i).KIJUN_KIN
                         .Cells(L_i, 16).Value = m_kaisyuData(L_i).KAISYU_DAY_2
                         .Cells(L_i, 14).Value = m_kaisyuData(L_i).KAISYU_MON_2
                         .Cells(L_i, 17).Text = m_kaisyuData(L_i).KAISYU_SYU_FL_2
-                        .Cells(L_i, 18).Text = MasterDefinitions.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(L_i).KAISYU_SYU_FL_2)
+                        .Cells(L_i, 18).Text = MstDef.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(L_i).KAISYU_SYU_FL_2)
                         .Cells(L_i, 19).Text = m_kaisyuData(L_i).TRK_YMD
                         .Cells(L_i, 20).Text = m_kaisyuData(L_i).MNT_YMD
                         .Cells(L_i, 21).Text = m_kaisyuData(L_i).INPMAN_RM

@@ -179,15 +179,15 @@ Partial Public Class CollectionMethodForm
                     ' Columns 6, 8 and 15 hold the code as text, and columns 7, 9 and 16 hold the
                     ' display name looked up from the matching value list.
                     .Cells(I, 6).Text = CInt(m_kaisyuData(I).KAISYU_SYU_FL_1)
-                    .Cells(I, 7).Text = MasterDefinitions.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(I).KAISYU_SYU_FL_1)
+                    .Cells(I, 7).Text = MstDef.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(I).KAISYU_SYU_FL_1)
                     .Cells(I, 8).Text = CInt(m_kaisyuData(I).HAIBUN_HOU_FL)
-                    .Cells(I, 9).Text = MasterDefinitions.GetValListNm(MDL_M23_Main.m_listHaibunHouFl, m_kaisyuData(I).HAIBUN_HOU_FL)
+                    .Cells(I, 9).Text = MstDef.GetValListNm(MDL_M23_Main.m_listHaibunHouFl, m_kaisyuData(I).HAIBUN_HOU_FL)
                     .Cells(I, 10).Value = m_kaisyuData(I).KIJUN_KIN
                     .Cells(I, 11).Value = m_kaisyuData(I).HAIBUN_RITU
                     .Cells(I, 12).Value = m_kaisyuData(I).KAISYU_MON_2
                     .Cells(I, 14).Value = m_kaisyuData(I).KAISYU_DAY_2
                     .Cells(I, 15).Text = CInt(m_kaisyuData(I).KAISYU_SYU_FL_2)
-                    .Cells(I, 16).Text = MasterDefinitions.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(I).KAISYU_SYU_FL_2)
+                    .Cells(I, 16).Text = MstDef.GetValListNm(MDL_M23_Main.m_listKaisyuSyuFl, m_kaisyuData(I).KAISYU_SYU_FL_2)
                     .Cells(I, 17).Text = m_kaisyuData(I).TRK_YMD
                     .Cells(I, 18).Text = m_kaisyuData(I).MNT_YMD
                     .Cells(I, 19).Text = m_kaisyuData(I).INPMAN
@@ -705,9 +705,9 @@ Partial Public Class CollectionMethodForm
 
                         ' Any mode other than Add or Edit leaves KousinSiji as set by Initialize.
                         If m_mode = MyMode.Add Then
-                            wRec.KousinSiji = MasterDefinitions.defKousin.Add
+                            wRec.KousinSiji = MstDef.defKousin.Add
                         ElseIf m_mode = MyMode.Edit Then
-                            wRec.KousinSiji = MasterDefinitions.defKousin.Upd
+                            wRec.KousinSiji = MstDef.defKousin.Upd
                         End If
 
                         kaisyuList.Add(wRec)
@@ -765,7 +765,7 @@ Partial Public Class CollectionMethodForm
         Dim cntLp As Integer
         Dim isBeginTranFlg As Boolean
         Dim callRtn As Integer
-        Dim mode As MasterDefinitions.defKousin
+        Dim mode As MstDef.defKousin
         Dim wRec As CollectionMethodRepository.CollectionMethodRecord = Nothing
         Dim rtn As Integer = -255
 
@@ -800,7 +800,7 @@ Partial Public Class CollectionMethodForm
             mode = PI_WriteData(0).KousinSiji
 
             Select Case mode
-                Case MasterDefinitions.defKousin.Add
+                Case MstDef.defKousin.Add
 
                     For cntLp = 0 To PI_WriteData.Count - 1
                         wRec = PI_WriteData(cntLp)
@@ -814,7 +814,7 @@ Partial Public Class CollectionMethodForm
                         End If
                     Next
 
-                Case MasterDefinitions.defKousin.Upd
+                Case MstDef.defKousin.Upd
                     ' cntLp is still 0 here, so the log names the first record's code and name.
                     FK01_WriteOpeLog("更新", "回収方法コード: " & PI_WriteData(cntLp).KAISYU_CD & ", 回収方法名: " & PI_WriteData(cntLp).KAISYU_NM)
                     ' The whole list goes to one update call, whereas Add inserts row by row.
@@ -823,7 +823,7 @@ Partial Public Class CollectionMethodForm
                         Exit Try
                     End If
 
-                Case MasterDefinitions.defKousin.Del
+                Case MstDef.defKousin.Del
                     FK01_WriteOpeLog("削除", "回収方法コード: " & PI_WriteData(cntLp).KAISYU_CD & ", 回収方法名: " & PI_WriteData(cntLp).KAISYU_NM)
                     callRtn = MDL_M23_Main.m_clsKaisyu.FncDelete(PI_WriteData(cntLp).KAISYU_CD, False, PO_ErrMsg)
                     If callRtn <> 0 Then

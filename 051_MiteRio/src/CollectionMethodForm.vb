@@ -17,7 +17,7 @@ Partial Public Class CollectionMethodForm
     Private m_SpdMouseDownFlg As Boolean = False
     Private m_itiranCd As String
     Private m_mode As MyMode
-    Private m_List As New List(Of MasterDefinitions.gtypMstListKoumoku)
+    Private m_List As New List(Of MstDef.gtypMstListKoumoku)
 
     Private components As System.ComponentModel.IContainer
 

@@ -99,11 +99,11 @@ Module MDL_M23_Main
     ''' <summary>
     ''' 回収手数料負担リスト
     ''' </summary>
-    Public m_listKaisyuSyuFl As New List(Of MasterDefinitions.gtypValList)
+    Public m_listKaisyuSyuFl As New List(Of MstDef.gtypValList)
     ''' <summary>
     ''' 振込手数料負担リスト
     ''' </summary>
-    Public m_listHaibunHouFl As New List(Of MasterDefinitions.gtypValList)
+    Public m_listHaibunHouFl As New List(Of MstDef.gtypValList)
 
 
 End Module

@@ -90,7 +90,7 @@ Partial Public Class DepositEntryForm
                 End If
 
                 '存在チェック(登録データのチェック時=>使用区分を問わず)
-                Dim rtn As Integer = GetTokskStruct(txtTokskCd.Text, MasterDefinitions.defFindSiyoKbn.All)
+                Dim rtn As Integer = GetTokskStruct(txtTokskCd.Text, MstDef.defFindSiyoKbn.All)
                 If rtn <> 0 Then
                     PO_FocusCtl = txtTokskCd
                     ' Only the not-found result writes a message here; other non-zero results
@@ -252,7 +252,7 @@ Ret:
 
                     ' The customer is looked up by the code stored on the slip, so a customer
                     ' removed from the master after the slip was saved stops the edit.
-                    rtn = GetTokskStruct(m_NykNew.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All)
+                    rtn = GetTokskStruct(m_NykNew.TOKSK_CD, MstDef.defFindSiyoKbn.All)
                     If rtn <> 0 Then
                         PO_FocusCtl = txtDenNo
                         If rtn = Com01Def.Com01Err.Inv Then
@@ -601,7 +601,7 @@ Ret:
             End If
 
             '請求先コード
-            rtn = GetTokskStruct(PI_TokskCd, MasterDefinitions.defFindSiyoKbn.All)
+            rtn = GetTokskStruct(PI_TokskCd, MstDef.defFindSiyoKbn.All)
             If rtn <> 0 Then
                 If rtn = Com01Def.Com01Err.Inv Then
                     ' The not-found code is returned as is so the caller can tell a deleted master

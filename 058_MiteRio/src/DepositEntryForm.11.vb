@@ -678,7 +678,7 @@ Partial Public Class DepositEntryForm
     '備考：
     '******************************************************************************
     Private Function GetTokskStruct(ByVal PI_TokskCd As String, _
-                                    Optional PI_FindSiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.All) As Integer
+                                    Optional PI_FindSiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.All) As Integer
         Dim iRet As Integer = -255
         Dim rtn As Integer
         Dim strErrMsg As String = ""

@@ -337,7 +337,7 @@ Partial Public Class DepositEntryForm
                         FK02.gusrFK02_TokskCdTop = BfTokskCd
                         If FK02.FK02_Search_Seqsk(txtTokskCd.Text, True _
                         , FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 _
-                        AndAlso GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                        AndAlso GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
 
                             '参照された得意先コードを設定
                             With m_Toksk
@@ -376,7 +376,7 @@ Partial Public Class DepositEntryForm
                 If FK02.FK02_Search_Seqsk(txtTokskCd.Text, True _
                 , FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) <> 0 Then Exit Sub
 
-                If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+                If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
 
                     '参照された得意先コードを設定
                     With m_Toksk
@@ -402,7 +402,7 @@ Partial Public Class DepositEntryForm
         End If
         If txtTokskCd.Text <> "" Then
             ' Looks the code up across all usage kinds, not only active customers.
-            If GetTokskStruct(txtTokskCd.Text, MasterDefinitions.defFindSiyoKbn.All) = 0 Then
+            If GetTokskStruct(txtTokskCd.Text, MstDef.defFindSiyoKbn.All) = 0 Then
 
                 '参照された得意先コードを設定
                 With m_Toksk

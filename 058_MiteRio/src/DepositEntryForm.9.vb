@@ -83,7 +83,7 @@ Partial Public Class DepositEntryForm
 
                 ' m_Toksk is read from 189 onward. This lookup runs first, and a failure stops
                 ' before any of those reads.
-                iRtn = GetTokskStruct(g_CopySetting.New_TOKSK_CD, MasterDefinitions.defFindSiyoKbn.All)
+                iRtn = GetTokskStruct(g_CopySetting.New_TOKSK_CD, MstDef.defFindSiyoKbn.All)
                 If iRtn <> 0 Then
 
                     ' Only a return of 15 gets its own text. Other failures keep sErrMsg as it was

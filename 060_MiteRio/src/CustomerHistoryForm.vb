@@ -714,20 +714,20 @@ Public Class CustomerHistoryForm
             ' Later steps test lblLogFl.Text, not LOG_FL, so these label strings act as the record
             ' kind. A LOG_FL value outside these three cases leaves the label and column setup
             ' from the previously shown record.
-            Select Case CType(drMain("LOG_FL"), MasterDefinitions.defLogFl)
-                Case MasterDefinitions.defLogFl.Add
+            Select Case CType(drMain("LOG_FL"), MstDef.defLogFl)
+                Case MstDef.defLogFl.Add
                     lblLogFl.Text = "新規"
                     lblLogFl.ForeColor = Color.Blue
                     spd1_Sheet1.Columns(enmCol.AftVal).Visible = False
                     spd1_Sheet1.Columns(enmCol.MainVal).Label = "新規登録"
 
-                Case MasterDefinitions.defLogFl.UpdBefore
+                Case MstDef.defLogFl.UpdBefore
                     lblLogFl.Text = "変更"
                     lblLogFl.ForeColor = Color.Green
                     spd1_Sheet1.Columns(enmCol.AftVal).Visible = True
                     spd1_Sheet1.Columns(enmCol.MainVal).Label = "変更前"
 
-                Case MasterDefinitions.defLogFl.Del
+                Case MstDef.defLogFl.Del
                     lblLogFl.Text = "削除"
                     lblLogFl.ForeColor = Color.Red
                     spd1_Sheet1.Columns(enmCol.AftVal).Visible = False
@@ -753,11 +753,11 @@ Public Class CustomerHistoryForm
             If ((m_rowIdx <> 0) AndAlso
                 ((lblLogFl.Text = "変更") Or (lblLogFl.Text = "削除"))) Then
                 drMain2 = m_dtMain.Rows(m_rowIdx - 1)
-                Select Case CType(drMain2("LOG_FL"), MasterDefinitions.defLogFl)
-                    Case MasterDefinitions.defLogFl.Del
+                Select Case CType(drMain2("LOG_FL"), MstDef.defLogFl)
+                    Case MstDef.defLogFl.Del
                         'Do nothing
 
-                    Case MasterDefinitions.defLogFl.UpdBefore
+                    Case MstDef.defLogFl.UpdBefore
                         ' When the earlier row is itself an update, its after-image replaces it.
                         ' The comparison is then against the state after that change, so any
                         ' difference means the field changed outside the registration screen, as
@@ -836,7 +836,7 @@ Public Class CustomerHistoryForm
                                       String.Format("{0,3}", m_dtMain.Rows.Count)
             ' For update records, the operator and timestamp come from the after-image row, so
             ' they describe the change itself rather than the state before it.
-            If CType(drMain("LOG_FL"), Integer) = MasterDefinitions.defLogFl.UpdBefore Then
+            If CType(drMain("LOG_FL"), Integer) = MstDef.defLogFl.UpdBefore Then
                 lblInpman.Text = drSub("INP_NM").ToString()
                 ' InvariantInfo keeps "/" and ":" as literal separators whatever the user's
                 ' culture is.

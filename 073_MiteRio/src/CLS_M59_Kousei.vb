@@ -1498,7 +1498,7 @@ Public Class CLS_M59_Kousei
         Dim INPMAN As String
         Dim CNTER As Integer
 
-        Dim KousinSiji As MasterDefinitions.defKousin     'マスタの更新指示
+        Dim KousinSiji As MstDef.defKousin     'マスタの更新指示
 
         Public Sub Initialize()
             Me.KANSEIHIN_CD = ""
@@ -1512,7 +1512,7 @@ Public Class CLS_M59_Kousei
             ' -1 makes FncUpdate skip the counter check in FncLockMyRec.
             Me.CNTER = -1
 
-            Me.KousinSiji = MasterDefinitions.defKousin.Skip
+            Me.KousinSiji = MstDef.defKousin.Skip
 
         End Sub
     End Structure

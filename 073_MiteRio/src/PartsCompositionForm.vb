@@ -1601,9 +1601,9 @@ KEY_HANDLED:
                 ' After F11 the label is "新規", so the copied lines are inserted under the new
                 ' code.
                 If lblMode.Text = "新規" Then
-                    kousei.KousinSiji = MasterDefinitions.defKousin.Add
+                    kousei.KousinSiji = MstDef.defKousin.Add
                 Else
-                    kousei.KousinSiji = MasterDefinitions.defKousin.Upd
+                    kousei.KousinSiji = MstDef.defKousin.Upd
                 End If
 
 
@@ -1668,19 +1668,19 @@ KEY_HANDLED:
             BlnBegin = True
 
             Select Case PI_WriteData.KousinSiji
-                Case MasterDefinitions.defKousin.Del
+                Case MstDef.defKousin.Del
                     '削除
                     FK01.FK01_WriteOpeLog("更新", "構成部品削除, 商品コード: " & txtKanseiHinCd.Text)
                     rtn = m_clsKousei.FncDelete(PI_WriteData.KANSEIHIN_CD, False, PO_ErrMsg)
                     If rtn <> C_OK Then Exit Try
 
-                Case MasterDefinitions.defKousin.Add
+                Case MstDef.defKousin.Add
                     '新規追加
                     FK01.FK01_WriteOpeLog("追加", "商品コード: " & txtKanseiHinCd.Text)
                     rtn = m_clsKousei.FncInsert(PI_WriteData, False, PO_ErrMsg)
                     If rtn <> C_OK Then Exit Try
 
-                Case MasterDefinitions.defKousin.Upd
+                Case MstDef.defKousin.Upd
                     '更新
                     FK01.FK01_WriteOpeLog("更新", "商品コード: " & txtKanseiHinCd.Text)
                     rtn = m_clsKousei.FncUpdate(PI_WriteData, False, PO_ErrMsg)
@@ -2018,7 +2018,7 @@ KEY_HANDLED:
                 End With
             Else
                 '商品情報取得
-                rtn = m_clsHin.GetOneHin(PI_HinCd, hin, msg, MasterDefinitions.defFindSiyoKbn.All)
+                rtn = m_clsHin.GetOneHin(PI_HinCd, hin, msg, MstDef.defFindSiyoKbn.All)
                 If rtn <> C_OK Then
                     If rtn = C_CONH_NOTHING Then
                         msg = "商品情報が取得できませんでした"

@@ -87,7 +87,7 @@ Public Module MDL_Menu_001
 
         Dim intRecCnt As Integer
         Dim blnTrnsStart As Boolean
-        Dim ret As ConnectionDefaults.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim strSQL As String
         Dim lngRetryCnt As Integer                                                          'リトライカウンタ
         Dim lngResult As Integer = -255
@@ -97,7 +97,7 @@ Public Module MDL_Menu_001
         Try
             blnTrnsStart = False
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Ok Then
+            If ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -130,7 +130,7 @@ Public Module MDL_Menu_001
             Do While lngRetryCnt < 3
 
                 ret = gcnnMain.RunSql(strSQL, intRecCnt)
-                If ret = ConnectionDefaults.Com01Err.LockErr Then
+                If ret = Com01Def.Com01Err.LockErr Then
                     lngRetryCnt = lngRetryCnt + 1
                     If lngRetryCnt < 3 Then
                         Continue Do
@@ -139,7 +139,7 @@ Public Module MDL_Menu_001
                         PO_ErrMsg = "他の端末で処理中のため、端末マスタを更新できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
+                ElseIf ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
                     GoTo Exit_Function
                 End If
@@ -156,7 +156,7 @@ Public Module MDL_Menu_001
 
             '端末マスタの更新をする
             ret = gcnnMain.Commit
-            If ret <> ConnectionDefaults.Com01Err.Ok Then
+            If ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの確定に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -196,7 +196,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
     Public Function FncRead_C01_TANMATU(ByRef PO_ds As DataSet, _
                                         ByRef PO_ErrMsg As String) As Integer
 
-        Dim ret As ConnectionDefaults.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim sql As New System.Text.StringBuilder()
         Dim lngResult As Integer = -255
 
@@ -210,7 +210,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
             End If
 
             '自サーバーの場合は有効期限内の端末のみ取得する
-            If (gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self) Then
+            If (gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self) Then
                 ' InvariantInfo keeps the digits and the Gregorian year fixed whatever the machine
                 ' culture is. The zero-padded yyyyMMdd form makes the string comparison follow
                 ' date order.
@@ -231,7 +231,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
             ' Only results below Success count as failure. Results above it fall through as
             ' success.
             Select Case ret
-                Case Is < ConnectionDefaults.Com01Err.Ok
+                Case Is < Com01Def.Com01Err.Ok
                     PO_ErrMsg = "端末マスタの取得に失敗しました。"
                     GoTo Exit_Function
             End Select
@@ -257,7 +257,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
     Public Function FncClear_C01_TANMATU_All(ByVal PI_RisId As String, _
                                              ByRef PO_ErrMsg As String) As Integer
 
-        Dim ret As ConnectionDefaults.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim sql As New System.Text.StringBuilder()
         Dim blnTrnsStart As Boolean = False
         Dim lngResult As Integer = -255
@@ -267,7 +267,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
             '-----　トランザクションの開始
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Ok Then
+            If ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -300,7 +300,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
                 '更新SQL実行
                 ret = gcnnMain.RunSql(sql.ToString, 0)
-                If ret = ConnectionDefaults.Com01Err.LockErr Then
+                If ret = Com01Def.Com01Err.LockErr Then
                     lngRetryCnt = lngRetryCnt + 1
                     If lngRetryCnt < 3 Then
                         Continue Do
@@ -308,7 +308,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                         PO_ErrMsg = "他の端末で処理中のため、端末マスタを更新できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
+                ElseIf ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
                     GoTo Exit_Function
                 End If
@@ -332,7 +332,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
                 '更新SQL実行
                 ret = gcnnMain.RunSql(sql.ToString, 0)
-                If ret = ConnectionDefaults.Com01Err.LockErr Then
+                If ret = Com01Def.Com01Err.LockErr Then
                     lngRetryCnt = lngRetryCnt + 1
                     If lngRetryCnt < 3 Then
                         Continue Do
@@ -340,7 +340,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                         PO_ErrMsg = "他の端末で処理中のため、起動PGﾃｰﾌﾞﾙを削除できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
+                ElseIf ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "起動PGﾃｰﾌﾞﾙの削除に失敗しました。"
                     GoTo Exit_Function
                 End If
@@ -382,7 +382,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                                              ByVal PI_OneRisId As String, _
                                              ByRef PO_ErrMsg As String) As Integer
 
-        Dim ret As ConnectionDefaults.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim sql As New System.Text.StringBuilder()
         Dim blnTrnsStart As Boolean = False
         Dim lngResult As Integer = -255
@@ -392,7 +392,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
             '-----　トランザクションの開始
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Ok Then
+            If ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo Exit_Function
             End If
@@ -419,7 +419,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
             Dim lngRetryCnt As Integer = 0
             Do While lngRetryCnt < 3
                 ret = gcnnMain.RunSql(sql.ToString, 0)
-                If ret = ConnectionDefaults.Com01Err.LockErr Then
+                If ret = Com01Def.Com01Err.LockErr Then
                     lngRetryCnt = lngRetryCnt + 1
                     If lngRetryCnt < 3 Then
                         Continue Do
@@ -429,7 +429,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
+                ElseIf ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
 
                     GoTo Exit_Function
@@ -452,7 +452,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
 
                 '更新SQL実行
                 ret = gcnnMain.RunSql(sql.ToString, 0)
-                If ret = ConnectionDefaults.Com01Err.LockErr Then
+                If ret = Com01Def.Com01Err.LockErr Then
                     lngRetryCnt = lngRetryCnt + 1
                     If lngRetryCnt < 3 Then
                         Continue Do
@@ -461,7 +461,7 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                         PO_ErrMsg = "他の端末で処理中のため、起動PGﾃｰﾌﾞﾙを削除できません。"
                         GoTo Exit_Function
                     End If
-                ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
+                ElseIf ret <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "起動PGﾃｰﾌﾞﾙの削除に失敗しました。"
 
                     GoTo Exit_Function
@@ -591,7 +591,7 @@ Bye_Bye:
                                            ByVal PI_PgId As String, _
                                            ByRef PO_ErrMsg As String) As Integer
 
-        Dim ret As ConnectionDefaults.Com01Err
+        Dim ret As Com01Def.Com01Err
         Dim sql As New System.Text.StringBuilder()
         Dim blnTrnsStart As Boolean = False
 
@@ -620,7 +620,7 @@ Bye_Bye:
 
             '-----　トランザクションの開始  
             ret = gcnnMain.BeginTrans
-            If ret <> ConnectionDefaults.Com01Err.Ok Then
+            If ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
 
                 GoTo Exit_Function
@@ -651,12 +651,12 @@ Bye_Bye:
 
             ' A lock is not retried here, unlike the other clear functions: the first LockErr
             ' returns -20 at once.
-            If ret = ConnectionDefaults.Com01Err.LockErr Then
+            If ret = Com01Def.Com01Err.LockErr Then
                 lngRetryCnt = lngRetryCnt + 1
                 PO_ErrMsg = "他の端末で処理中のため、起動プログラムデータを削除できません。"
                 lngResult = -20
                 GoTo Exit_Function
-            ElseIf ret <> ConnectionDefaults.Com01Err.Ok Then
+            ElseIf ret <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "起動プログラムデータの削除に失敗しました。"
                 GoTo Exit_Function
             End If

@@ -35,7 +35,7 @@ Public Class frmAutoUpdate
 
             ' For a cloud database server the folder is fixed, and the PC name box holds the web
             ' server's download folder name.
-            If FK01.gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud Then
+            If FK01.gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
                 txtSrcDir.Enabled = False
                 btnSansyo.Enabled = False
                 Label6.Text = "Webサーバー上のダウンロードフォルダ名を指定してください"

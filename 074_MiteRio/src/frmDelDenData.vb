@@ -195,7 +195,7 @@ Public Class frmDelDenData
         Dim rtn As Integer = -255
 
         Dim L_Sql As New System.Text.StringBuilder
-        Dim L_Data As ConnectionDefaults.Com01Err
+        Dim L_Data As Com01Def.Com01Err
         Dim L_DS As DataSet = Nothing
 
         Try
@@ -329,7 +329,7 @@ Public Class frmDelDenData
                 ' Inv is accepted along with Ok, so finding no work tables still lets the deletion
                 ' go ahead. Any other result leaves rtn at -255, and the caller stops before any
                 ' data is touched.
-                Case ConnectionDefaults.Com01Err.Ok, ConnectionDefaults.Com01Err.Inv
+                Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     'データ存在する場合に処理継続
 
                     For i As Integer = 0 To L_DS.Tables(0).Rows.Count - 1 Step 1

@@ -30,7 +30,7 @@ Public Class frmDelKaisyaData
 
         Try
 
-            m_clsKaisya = New CLS_M02_Kaisya(gcnnMain)
+            m_clsKaisya = New CompanyRepository(gcnnMain)
 
             DS = New DataSet
 
@@ -183,7 +183,7 @@ Public Class frmDelKaisyaData
                     End If
 
 
-                    If m_clsKaisya.m_Com01.BeginTrans() <> 0 Then
+                    If m_clsKaisya.Database.BeginTrans() <> 0 Then
                         sErrMsg = "トランザクションの開始に失敗しました。"
                         Exit Try
                     End If
@@ -198,7 +198,7 @@ Public Class frmDelKaisyaData
                         Exit Try
                     End If
 
-                    m_clsKaisya.m_Com01.Commit()
+                    m_clsKaisya.Database.Commit()
                     blnTranBegin = False
 
                     MessageBox.Show("【" & cboDelKaisya.Text & "】の会社データを削除しました。", "メインメニュー", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -232,7 +232,7 @@ Public Class frmDelKaisyaData
                 MessageBox.Show(sErrMsg, "メインメニュー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
             If blnTranBegin = True Then
-                m_clsKaisya.m_Com01.RollBack()
+                m_clsKaisya.Database.RollBack()
                 blnTranBegin = False
             End If
 
@@ -260,7 +260,7 @@ Public Class frmDelKaisyaData
     Private Function GetDelKaista_TableNm(ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255
-        Dim intErr As ConnectionDefaults.Com01Err
+        Dim intErr As Com01Def.Com01Err
 
         Dim sSQL As New System.Text.StringBuilder
         Dim DS As DataSet = Nothing
@@ -293,7 +293,7 @@ Public Class frmDelKaisyaData
             intErr = gcnnMain.ExecuteAdapter(sSQL.ToString, DS, "")
 
             If intErr <> 0 Then
-                If intErr = ConnectionDefaults.Com01Err.Inv Then
+                If intErr = Com01Def.Com01Err.Inv Then
                     ' On Inv this returns 15 with an empty message, so the caller closes the
                     ' dialog without showing an error.
                     intRtn = 15
@@ -339,7 +339,7 @@ Public Class frmDelKaisyaData
     Private Function DelKaistaData(PI_KAISYA_CD As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255
-        Dim intErr As ConnectionDefaults.Com01Err
+        Dim intErr As Com01Def.Com01Err
 
         Dim sSQL As New System.Text.StringBuilder
         Dim DS As DataSet = Nothing
@@ -363,7 +363,7 @@ Public Class frmDelKaisyaData
                 intErr = gcnnMain.RunSql(sSQL.ToString, 0)
 
                 If intErr <> 0 Then
-                    If intErr = ConnectionDefaults.Com01Err.Inv Then
+                    If intErr = Com01Def.Com01Err.Inv Then
                         ' Returns 15 with an empty message, as GetDelKaista_TableNm does. The
                         ' caller then rolls back without showing an error.
                         intRtn = 15

@@ -33,7 +33,7 @@ Public Class frmKaisyaSet
             StartPosition = FormStartPosition.CenterScreen      '画面中央表示
 
             If Trim(gstrKaiCd) = "" Then
-                Dim clsM02 As New CLS_M02_Kaisya(gcnnMain)
+                Dim clsM02 As New CompanyRepository(gcnnMain)
                 w_odsTmp = New DataSet
                 w_rtn = clsM02.GetKaisya(w_odsTmp, "", w_ErrMsg)
                 If w_rtn <> 0 Then
@@ -77,9 +77,9 @@ Public Class frmKaisyaSet
 
             txtPassword.Text = ""
 
-            If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud Then
+            If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
                 lblInformation.Text = "Connection : SQL Azure" & vbCrLf & m_VerChkFileNm.Replace(".txt", "")
-            ElseIf gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then
+            ElseIf gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
                 lblInformation.Text = "Connection : SQL Azure(Self)" & vbCrLf & m_VerChkFileNm.Replace(".txt", "")
             Else
                 lblInformation.Text = "Connection : LAN" & vbCrLf & m_VerChkFileNm.Replace(".txt", "")
@@ -250,7 +250,7 @@ Public Class frmKaisyaSet
 
         Dim w_rtn As Integer
         Dim w_Tran As Boolean
-        Dim w_com01Err As ConnectionDefaults.Com01Err
+        Dim w_com01Err As Com01Def.Com01Err
         Dim w_sqlstr As String
         Dim w_retryCnt As Integer
         Dim intRtn As Integer = -255
@@ -260,7 +260,7 @@ Public Class frmKaisyaSet
             PO_ErrMsg = ""
             'トランザクションの開始
             w_com01Err = gcnnMain.BeginTrans()
-            If w_com01Err <> ConnectionDefaults.Com01Err.Ok Then
+            If w_com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Return intRtn
             End If
@@ -285,7 +285,7 @@ Public Class frmKaisyaSet
             w_retryCnt = 0
             Do While w_retryCnt < 3     'ロックの場合3回までリトライ
                 w_com01Err = gcnnMain.RunSql(w_sqlstr, w_rtn)
-                If w_com01Err = ConnectionDefaults.Com01Err.LockErr Then
+                If w_com01Err = Com01Def.Com01Err.LockErr Then
                     w_retryCnt = w_retryCnt + 1
                     If w_retryCnt >= 3 Then
                         intRtn = -20
@@ -293,7 +293,7 @@ Public Class frmKaisyaSet
                         Return intRtn
                     End If
                     Continue Do
-                ElseIf w_com01Err <> ConnectionDefaults.Com01Err.Ok Then
+                ElseIf w_com01Err <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "端末マスタの更新に失敗しました。"
                     Return intRtn
                 End If
@@ -305,7 +305,7 @@ Public Class frmKaisyaSet
                 End If
             Loop
             w_com01Err = gcnnMain.Commit()
-            If w_com01Err <> ConnectionDefaults.Com01Err.Ok Then
+            If w_com01Err <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの確定に失敗しました。"
                 Return intRtn
             End If

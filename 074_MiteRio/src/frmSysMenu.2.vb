@@ -94,10 +94,10 @@ Partial Public Class frmSysMenu
 
             'ローカルマシン名セット
             'Azureマネージドインスタンスの場合
-            If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud Then
+            If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " + gstrTanmatuName + "  /Connection : SQL Azure"
                 'ローカルのSQLServerに接続しているが、Azureの操作を行う(デモ環境用及び設定連携の移送)
-            ElseIf gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then
+            ElseIf gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " + gstrTanmatuName + "  /Connection : SQL Azure(Self)"
             Else
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " + gstrTanmatuName + "  /Connection : LAN"
@@ -106,13 +106,13 @@ Partial Public Class frmSysMenu
             stlblTanmatu.Text = stlblTanmatu.Text + "  / " + m_VerChkFileNm.Replace(".txt", "")
             ' IndexOf = 0 means the database name starts with "Demo" or "demo". Other casings do
             ' not match.
-            If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud And (gcnnMain.DatabaseNm.IndexOf("Demo") = 0 Or gcnnMain.DatabaseNm.IndexOf("demo") = 0) Then
+            If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud And (gcnnMain.DatabaseNm.IndexOf("Demo") = 0 Or gcnnMain.DatabaseNm.IndexOf("demo") = 0) Then
                 lblCloudMsg.Visible = True
             Else
                 lblCloudMsg.Visible = False
             End If
 
-            If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then
+            If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
                 lblSelfUserID.Text = "ユーザID: " + m_selfUserId
                 lblSelfUserID.Visible = True
             Else
@@ -323,7 +323,7 @@ Partial Public Class frmSysMenu
 
                     'DBバックアップはクラウド接続時は表示しない
                     If strPgid = C_PGID_DB_BACKUP Then
-                        If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud OrElse gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then
+                        If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud OrElse gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
                             strPgid = "99999999"
                         End If
                     End If
@@ -382,8 +382,8 @@ Partial Public Class frmSysMenu
         ToolStrip_LU30.Click, ToolStrip_LU31.Click, ToolStrip_LU11.Click, ToolStrip_LU14.Click, ToolStrip_LU20.Click,
         ToolStrip_LU21.Click, ToolStrip_LU19.Click, ToolStrip_LU07.Click, ToolStrip_LU08.Click, ToolStrip_LU61.Click,
         ToolStrip_LU43.Click, ToolStrip_LU52.Click, ToolStrip_LU51.Click, ToolStrip_LU41.Click, ToolStrip_LU22.Click,
-        ToolStrip_LU42.Click, lblUriDoc_21.Click, lblUriDoc_9.Click, lblUriDoc_20.Click, lblUriDoc_19.Click,
-        lblUriDoc_18.Click, lblUriDoc_17.Click, lblUriDoc_16.Click, lblUriDoc_14.Click, lblUriDoc_13.Click,
+        ToolStrip_LU42.Click, LinkUriDoc21.Click, LinkUriDoc09.Click, LinkUriDoc20.Click, LinkUriDoc19.Click,
+        LinkUriDoc18.Click, lblUriDoc_17.Click, lblUriDoc_16.Click, lblUriDoc_14.Click, lblUriDoc_13.Click,
         lblUriDoc_12.Click, lblUriDoc_11.Click, lblUriDoc_10.Click, lblUriDoc_8.Click, lblUriDoc_7.Click,
         lblUriDoc_6.Click, lblUriDoc_5.Click, lblUriDoc_4.Click, lblUriDoc_3.Click, lblUriDoc_2.Click,
         lblSirDoc_7.Click, lblSirDoc_8.Click, lblSirDoc_6.Click, lblSirDoc_5.Click, lblSirDoc_4.Click,
@@ -408,7 +408,7 @@ Partial Public Class frmSysMenu
         Button80.Click, Button81.Click, Button82.Click, Button83.Click, Button84.Click,
         Button85.Click, Button86.Click, Button87.Click, Button88.Click, Button89.Click,
         Button90.Click, ToolStrip_LU33.Click, ToolStrip_LS43.Click, ToolStrip_LS41.Click, ToolStrip_LZ62.Click,
-        lblUriDoc_22.Click, lblSirDoc_10.Click, lblSirDoc_9.Click, lblZaiDoc_6.Click, Button20.Click,
+        UriDocLink22.Click, SirDocLink10.Click, SirDocLink9.Click, ZaiDocLink6.Click, Button20.Click,
         Button21.Click, Button39.Click, Button23.Click, LinkLabel1.Click, LinkLabel2.Click,
         LinkLabel5.Click, LinkLabel4.Click, LinkLabel3.Click, Button42.Click, lblZaiDoc_7.Click,
         ToolStrip_LZ15.Click, lblGaiDoc_4.Click, Button44.Click, Button66.Click, Button68.Click,
@@ -731,27 +731,27 @@ Partial Public Class frmSysMenu
     End Sub
 
     Private Sub LabelMouseMove(sender As Object, e As EventArgs) Handles _
-        lblUriDoc_21.MouseMove, lblUriDoc_9.MouseMove, lblUriDoc_20.MouseMove, lblUriDoc_19.MouseMove, lblUriDoc_18.MouseMove,
+        LinkUriDoc21.MouseMove, LinkUriDoc09.MouseMove, LinkUriDoc20.MouseMove, LinkUriDoc19.MouseMove, LinkUriDoc18.MouseMove,
         lblUriDoc_17.MouseMove, lblUriDoc_16.MouseMove, lblUriDoc_14.MouseMove, lblUriDoc_13.MouseMove, lblUriDoc_12.MouseMove,
         lblUriDoc_11.MouseMove, lblUriDoc_10.MouseMove, lblUriDoc_8.MouseMove, lblUriDoc_7.MouseMove, lblUriDoc_6.MouseMove,
         lblUriDoc_5.MouseMove, lblUriDoc_4.MouseMove, lblUriDoc_3.MouseMove, lblUriDoc_2.MouseMove, lblSirDoc_7.MouseMove,
         lblSirDoc_8.MouseMove, lblSirDoc_6.MouseMove, lblSirDoc_5.MouseMove, lblSirDoc_4.MouseMove, lblSirDoc_3.MouseMove,
         lblSirDoc_2.MouseMove, lblSirDoc_1.MouseMove, lblZaiDoc_5.MouseMove, lblZaiDoc_4.MouseMove, lblZaiDoc_3.MouseMove,
-        lblZaiDoc_2.MouseMove, lblZaiDoc_1.MouseMove, lblUriDoc_22.MouseMove, lblSirDoc_10.MouseMove, lblSirDoc_9.MouseMove,
-        lblZaiDoc_6.MouseMove, lblZaiDoc_7.MouseMove, lblZaiDoc_8.MouseMove
+        lblZaiDoc_2.MouseMove, lblZaiDoc_1.MouseMove, UriDocLink22.MouseMove, SirDocLink10.MouseMove, SirDocLink9.MouseMove,
+        ZaiDocLink6.MouseMove, lblZaiDoc_7.MouseMove, lblZaiDoc_8.MouseMove
         ' Every listed control must be a LinkLabel, or the cast throws.
         CType(sender, LinkLabel).LinkColor = Color.FromArgb(209, 22, 112)
     End Sub
 
     Private Sub LabelMouseLeave(sender As Object, e As EventArgs) Handles _
-        lblUriDoc_21.MouseLeave, lblUriDoc_9.MouseLeave, lblUriDoc_20.MouseLeave, lblUriDoc_19.MouseLeave, lblUriDoc_18.MouseLeave,
+        LinkUriDoc21.MouseLeave, LinkUriDoc09.MouseLeave, LinkUriDoc20.MouseLeave, LinkUriDoc19.MouseLeave, LinkUriDoc18.MouseLeave,
         lblUriDoc_17.MouseLeave, lblUriDoc_16.MouseLeave, lblUriDoc_14.MouseLeave, lblUriDoc_13.MouseLeave, lblUriDoc_12.MouseLeave,
         lblUriDoc_11.MouseLeave, lblUriDoc_10.MouseLeave, lblUriDoc_8.MouseLeave, lblUriDoc_7.MouseLeave, lblUriDoc_6.MouseLeave,
         lblUriDoc_5.MouseLeave, lblUriDoc_4.MouseLeave, lblUriDoc_3.MouseLeave, lblUriDoc_2.MouseLeave, lblSirDoc_7.MouseLeave,
         lblSirDoc_8.MouseLeave, lblSirDoc_6.MouseLeave, lblSirDoc_5.MouseLeave, lblSirDoc_4.MouseLeave, lblSirDoc_3.MouseLeave,
         lblSirDoc_2.MouseLeave, lblSirDoc_1.MouseLeave, lblZaiDoc_5.MouseLeave, lblZaiDoc_4.MouseLeave, lblZaiDoc_3.MouseLeave,
-        lblZaiDoc_2.MouseLeave, lblZaiDoc_1.MouseLeave, lblUriDoc_22.MouseLeave, lblSirDoc_10.MouseLeave, lblSirDoc_9.MouseLeave,
-        lblZaiDoc_6.MouseLeave, LinkLabel1.MouseLeave, LinkLabel2.MouseLeave, LinkLabel5.MouseLeave, LinkLabel4.MouseLeave,
+        lblZaiDoc_2.MouseLeave, lblZaiDoc_1.MouseLeave, UriDocLink22.MouseLeave, SirDocLink10.MouseLeave, SirDocLink9.MouseLeave,
+        ZaiDocLink6.MouseLeave, LinkLabel1.MouseLeave, LinkLabel2.MouseLeave, LinkLabel5.MouseLeave, LinkLabel4.MouseLeave,
         LinkLabel3.MouseLeave, lblZaiDoc_7.MouseLeave, lblGaiDoc_4.MouseLeave, lblGaiDoc_5.MouseLeave, lblZaiDoc_8.MouseLeave
         CType(sender, LinkLabel).LinkColor = Color.MidnightBlue
     End Sub

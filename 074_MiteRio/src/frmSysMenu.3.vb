@@ -99,8 +99,8 @@ Partial Public Class frmSysMenu
                 Dim intCount As Integer = 0
                 Do
                     Thread.Sleep(100)       'WAIT
-                    ' ReadPgHandle returns 0 once the previous screen has closed, 15 while it is
-                    ' still open, and any other value on error.
+                    ' ReadPgHandle returns 0 once the started program has registered its window in
+                    ' C14_ACTIVE_PG, 15 while it has not yet, and any other value on error.
                     intRtn = ReadPgHandle(mstrPgid, strMsg)
                     Select Case intRtn
                         Case 0
@@ -245,19 +245,19 @@ Partial Public Class frmSysMenu
                         ' Matching is on the exact caption text, including any "(&J)" accelerator,
                         ' so renaming a menu caption silently disables its rule. The licence item
                         ' stays visible only on a Self server.
-                        If gcnnMain.m_DBServerFl <> ConnectionDefaults.genmDBServerFl.Self Then targetToolStrip.Visible = False
+                        If gcnnMain.m_DBServerFl <> Com01Def.genmDBServerFl.Self Then targetToolStrip.Visible = False
                     End If
 
                     'ローカルのみ使用可能　サーバ情報確認後追加
                     If targetToolStrip.Text = "自動更新設定(&J)" Then
                         ' Auto-update and remote maintenance are the reverse: they are hidden only
                         ' on a Self server.
-                        If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then targetToolStrip.Visible = False
+                        If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then targetToolStrip.Visible = False
                     End If
 
                     'ローカルのみ使用可能　サーバ情報確認後追加
                     If targetToolStrip.Text = "リモート保守ソフト" Then
-                        If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then targetToolStrip.Visible = False
+                        If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then targetToolStrip.Visible = False
                     End If
                 End If
             Next
@@ -325,9 +325,9 @@ Partial Public Class frmSysMenu
             If intRtn < 0 Then Exit Sub
 
             'ステータスバーにログイン者名称設定
-            If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Cloud Then
+            If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Cloud Then
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : SQL Azure"
-            ElseIf gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then
+            ElseIf gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : SQL Azure(Self)"
             Else
                 stlblTanmatu.Text = "ﾛｰｶﾙﾏｼｰﾝ名 : " & gstrTanmatuName & "  /Connection : LAN"

@@ -146,7 +146,7 @@ Public Class frmTanmatuState
 
                 ' Column 6 is shown only for the Self server flag. ShowTanmatuState fills it under
                 ' the same test, so the two conditions must stay alike.
-                spdMain_Sheet1.Columns(6).Visible = (gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self)
+                spdMain_Sheet1.Columns(6).Visible = (gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self)
 
                 '起動状況表示
                 ShowTanmatuState()
@@ -235,7 +235,7 @@ Public Class frmTanmatuState
                     .Cells(i, enmCol.Kaisya).Text = ds.Tables(0).Rows(i).Item("KAISYA_CD")
                     .Cells(i, enmCol.Tanto).Text = ds.Tables(0).Rows(i).Item("INPMAN")
                     .Cells(i, enmCol.KidoDate).Text = ds.Tables(0).Rows(i).Item("MNT_YMD")
-                    If gcnnMain.m_DBServerFl = ConnectionDefaults.genmDBServerFl.Self Then
+                    If gcnnMain.m_DBServerFl = Com01Def.genmDBServerFl.Self Then
                         .Cells(i, enmCol.YukoLimitYmd).Text = Com06_DayFmt(ds.Tables(0).Rows(i).Item("YUKO_LIMIT_YMD"))
                     End If
 

@@ -45,7 +45,7 @@ Public Class CLS_M09_HinInsatu
 
         ''' <summary>この構造体を使用する処理の更新指示</summary>
         ''' <remarks>ワークで使う事に注意</remarks>
-        Dim KousinSiji As MasterDefs.defKousin
+        Dim KousinSiji As MstDef.defKousin
 
         Public Sub Initialize()
             TOKSK_CD = ""
@@ -63,7 +63,7 @@ Public Class CLS_M09_HinInsatu
             ' An initialized struct passed to FncUpdate is therefore not checked against
             ' concurrent changes. The read query also returns -1 for products without a print row.
             CNTER = -1
-            KousinSiji = MasterDefs.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 

@@ -1660,15 +1660,15 @@ Public Class FRM_M09_001
                 HinInsatu = PI_WriteData(i)
 
                 Select Case HinInsatu.KousinSiji
-                    Case MasterDefs.defKousin.Del
+                    Case MstDef.defKousin.Del
                         FK01.FK01_WriteOpeLog("更新", "削除, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
                         If m_clsHinInsatu.FncDelete(HinInsatu, False, PO_ErrMsg) <> 0 Then Exit Function
 
-                    Case MasterDefs.defKousin.Add
+                    Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("更新", "追加, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
                         If m_clsHinInsatu.FncInsert(HinInsatu, False, PO_ErrMsg) <> 0 Then Exit Function
 
-                    Case MasterDefs.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("更新", "更新, " & strLogWork & ", 商品コード: " & HinInsatu.HIN_CD)
                         If m_clsHinInsatu.FncUpdate(HinInsatu, False, PO_ErrMsg) <> 0 Then Exit Function
 

@@ -101,9 +101,9 @@ Public Class FRM_M09_002
             End If
 
             If CType(sender, Control).Name = "btnExcel" Then
-                wkFrm = New FRM_FK09_001(MasterDefs.defMstOutListType.Excel, "印刷用商品コード")
+                wkFrm = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "印刷用商品コード")
             Else
-                wkFrm = New FRM_FK09_001(MasterDefs.defMstOutListType.Text, "印刷用商品コード")
+                wkFrm = New FRM_FK09_001(MstDef.defMstOutListType.Text, "印刷用商品コード")
             End If
 
             '出力項目を作成
@@ -162,8 +162,8 @@ Public Class FRM_M09_002
     ''' returned by GetHinInsatu. Every item here is xlText, so the exporters take their text
     ''' branches.
     ''' </summary>
-    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MasterDefs.gtypMstListKoumoku))
-        Dim wkItem As MasterDefs.gtypMstListKoumoku
+    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
+        Dim wkItem As MstDef.gtypMstListKoumoku
         With PO_KoumokuList
             .Clear()
             ' wkItem is reused for every column, so each block starts with Initialize.
@@ -175,7 +175,7 @@ Public Class FRM_M09_002
             End If
             ' The column stays TOKSK_CD for suppliers too; only the heading changes.
             wkItem.SqlColNm = "TOKSK_CD"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
 
@@ -187,35 +187,35 @@ Public Class FRM_M09_002
                 wkItem.JpnColNm = "仕入先略名"
             End If
             wkItem.SqlColNm = "TOKSK_RM"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
 
             wkItem.Initialize()
             wkItem.JpnColNm = "商品コード"
             wkItem.SqlColNm = "HIN_CD"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
 
             wkItem.Initialize()
             wkItem.JpnColNm = "品名"
             wkItem.SqlColNm = "M52_HIN_NM"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
 
             wkItem.Initialize()
             wkItem.JpnColNm = gstrKIKAKU_TITLE
             wkItem.SqlColNm = "M52_HIN_NM2"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
 
             wkItem.Initialize()
             wkItem.JpnColNm = "印刷用商品コード"
             wkItem.SqlColNm = "OUTHIN_CD"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
 
@@ -226,7 +226,7 @@ Public Class FRM_M09_002
                 wkItem.JpnColNm = "仕入先専用品名"
             End If
             wkItem.SqlColNm = "HIN_NM"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
 
@@ -237,7 +237,7 @@ Public Class FRM_M09_002
                 wkItem.JpnColNm = "仕入先専用" & gstrKIKAKU_TITLE
             End If
             wkItem.SqlColNm = "HIN_NM2"
-            wkItem.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            wkItem.XlsDataType = MstDef.defMstListExcelFormat.xlText
             wkItem.checked = False
             .Add(wkItem)
         End With
@@ -246,7 +246,7 @@ Public Class FRM_M09_002
     ''' <summary>
     ''' Returns 0 on success and -255 otherwise; PO_ErrMsg carries the message the caller shows.
     ''' </summary>
-    Private Function MakeTxt(ByRef PI_OutList As List(Of MasterDefs.gtypMstListKoumoku), ByRef PI_FileNm As String,
+    Private Function MakeTxt(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String,
                              ByRef PI_ColTitle As Boolean, ByRef PI_Kugiri As String, ByRef PI_Kakomi As String,
                              ByRef PO_ErrMsg As String) As Integer
         Dim wkRec As String = ""
@@ -318,7 +318,7 @@ Public Class FRM_M09_002
                         Dim wkJpnColName = PI_OutList(I2).JpnColNm
                         ' Numeric columns use FormatStr, and Null is written as 0 in that format,
                         ' e.g. "0" under "#,##0".
-                        If PI_OutList(I2).XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral Then
+                        If PI_OutList(I2).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral Then
                             If Not wkDt.Rows(I1).IsNull(wkColName) Then
                                 wkRec = wkRec & Format(wkDt.Rows(I1).Item(wkColName), PI_OutList(I2).FormatStr)
                             Else
@@ -381,7 +381,7 @@ Public Class FRM_M09_002
     ''' Writes the workbook with EPPlus, so Excel is needed only to open the saved file. Return
     ''' rules are the same as MakeTxt.
     ''' </summary>
-    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MasterDefs.gtypMstListKoumoku), ByRef PI_FileNm As String,
+    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String,
         ByRef PO_ErrMsg As String) As Integer
         Dim wkDs As DataSet = Nothing
 
@@ -431,7 +431,7 @@ Public Class FRM_M09_002
                 ' Columns without a numeric format are set to text ("@"), so a code such as 00123
                 ' keeps its leading zeros.
                 exSheet.Column(J + 1).Style.Font.Name = "Meiryo UI"
-                If PI_OutList(J).XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(J).FormatStr <> "" Then
+                If PI_OutList(J).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(J).FormatStr <> "" Then
                     exSheet.Column(J + 1).Style.Numberformat.Format = PI_OutList(J).FormatStr
                 Else
                     exSheet.Column(J + 1).Style.Numberformat.Format = "@"
@@ -448,7 +448,7 @@ Public Class FRM_M09_002
                         ' Must agree with the column style test above: only xlGeneral columns with
                         ' a FormatStr get numeric values through CDec, and a non-numeric value
                         ' there throws into the Catch.
-                        If PI_OutList(I2).XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral And PI_OutList(I2).FormatStr <> "" Then
+                        If PI_OutList(I2).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(I2).FormatStr <> "" Then
                             If Not .IsNull(wkColName) Then
                                 exSheet.Cells(wkRow, I2 + 1).Value = CDec(.Item(wkColName))
                             Else

@@ -1001,7 +1001,7 @@ Public Class CLS_C02_HanbNdo
         Dim INPMAN As String            '入力者          
         Dim CNTER As Integer            'カウンタ
         'その他ADHOCとしては不要
-        Dim KousinSiji As MasterDefinitions.defKousin    '更新指示
+        Dim KousinSiji As MstDef.defKousin    '更新指示
 
         ''' <summary>
         ''' Defaults: empty strings, KISU 1, CNTER -1 and KousinSiji Skip. A structure used
@@ -1032,7 +1032,7 @@ Public Class CLS_C02_HanbNdo
             ' to FncUpdate.
             CNTER = -1
             ' KousinSiji is not read or written by any SQL in this class.
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
 
 
         End Sub

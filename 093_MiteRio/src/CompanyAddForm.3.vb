@@ -81,7 +81,7 @@ Partial Public Class CompanyAddForm
 
             ' 会社マスタ入力
             typKaisya.Initialize()
-            typKaisya.KousinSiji = MasterDefinitions.defKousin.Add
+            typKaisya.KousinSiji = MstDef.defKousin.Add
             typKaisya.Code = m_NewKaisyaCd
             typKaisya.Name = Trim(txtNm.Text)
             typKaisya.ShortName = Trim(txtRm.Text)

@@ -691,7 +691,7 @@ Public Class CompanyRepository
         ''' <summary>
         ''' Never set from the database. After Initialize it is Skip until a screen sets it.
         ''' </summary>
-        Dim KousinSiji As MasterDefinitions.defKousin  '更新区分
+        Dim KousinSiji As MstDef.defKousin  '更新区分
         Public Sub Initialize()
             Code = ""
             Name = ""
@@ -712,7 +712,7 @@ Public Class CompanyRepository
             ' -1 marks a record that was not read from the table, and FncLockMyRec treats it as
             ' "do not compare".
             CNTER = -1
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 End Class

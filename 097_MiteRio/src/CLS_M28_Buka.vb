@@ -19,7 +19,7 @@ Public Class CLS_M28_Buka
         Public INPMAN As String                             '入力者
         Public CNTER As Integer                             'ロックカウンタ
         '↓再計算実行状況
-        Public KousinSiji As MasterDefinitions.defKousin    '更新指示
+        Public KousinSiji As MstDef.defKousin    '更新指示
         '↑再計算実行状況
         Public Sub Initialize()
             Me.Code = ""
@@ -36,7 +36,7 @@ Public Class CLS_M28_Buka
             ' -1 marks a record not read from the table, and FncLockMyRec treats it as no counter
             ' to compare.
             Me.CNTER = -1
-            Me.KousinSiji = MasterDefinitions.defKousin.Skip
+            Me.KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 #End Region
@@ -409,7 +409,7 @@ Public Class CLS_M28_Buka
     Public Function GetOneBuka(ByVal PI_Cd As String _
                               , ByRef PO_Data As gtypBuka _
                               , ByRef PO_ErrMsg As String _
-                     , Optional ByRef PI_SiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn) As Integer
+                     , Optional ByRef PI_SiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.SiyoOn) As Integer
 
         Dim RtCode As Int32 = -255
 

@@ -24,7 +24,7 @@ Public Class CLS_M29_Tanto
         Dim INPMAN As String        '入力担当者
         Dim CNTER As Integer        'カウンター
 
-        Dim KousinSiji As MasterDefinitions.defKousin
+        Dim KousinSiji As MstDef.defKousin
 
         Public Sub Initialize()
             Code = ""
@@ -46,7 +46,7 @@ Public Class CLS_M29_Tanto
             INPMAN = ""
             CNTER = -1
 
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
     ''' <summary>担当者マスターの検索条件用構造体</summary>
@@ -58,7 +58,7 @@ Public Class CLS_M29_Tanto
         Dim Rm_Like As String                   '略称の部分一致検索条件
         Dim BukaCd As String                    '検索時 部課コード
         Dim BusinessCodeFilter As String        '検索時 拠点コード
-        Dim UseFilter As MasterDefinitions.defFindSiyoKbn    '使用区分による検索条件
+        Dim UseFilter As MstDef.defFindSiyoKbn    '使用区分による検索条件
         Dim TrkDate1 As String                  '登録年月日
         Dim TrkDate2 As String                  '登録年月日
         Dim MntDate1 As String                  '最終更新年月日
@@ -75,7 +75,7 @@ Public Class CLS_M29_Tanto
             Rm_Like = ""
             BukaCd = ""
             BusinessCodeFilter = ""
-            UseFilter = MasterDefinitions.defFindSiyoKbn.All
+            UseFilter = MstDef.defFindSiyoKbn.All
             TrkDate1 = ""
             TrkDate2 = ""
             MntDate1 = ""
@@ -284,7 +284,7 @@ Public Class CLS_M29_Tanto
             If .BusinessCodeFilter <> "" Then
                 FncMakeSqlRead += " BK.JIGYOU_CD = '" & Replace(.BusinessCodeFilter, "'", "''") & "' AND "
             End If
-            If .UseFilter <> MasterDefinitions.defFindSiyoKbn.All Then
+            If .UseFilter <> MstDef.defFindSiyoKbn.All Then
                 FncMakeSqlRead += " TN.SIYO_KBN = '" & .UseFilter & "' AND "
             End If
             If .TrkDate1 <> "" Then
@@ -332,7 +332,7 @@ Public Class CLS_M29_Tanto
     Public Function GetOneTanto(PI_Cd As String _
                               , ByRef PO_Data As gtypTanto _
                               , ByRef PO_ErrMsg As String _
-                              , Optional ByRef PI_SiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn) As Integer
+                              , Optional ByRef PI_SiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.SiyoOn) As Integer
 
         Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String

@@ -926,7 +926,7 @@ Public Class OfficeRepository
         Public UpdatedDate As String
         Public INPMAN As String
         Public CNTER As Integer
-        Public KousinSiji As MasterDefinitions.defKousin
+        Public KousinSiji As MstDef.defKousin
         Public Sub Initialize()
             Me.Code = ""
             Me.Name = ""
@@ -948,7 +948,7 @@ Public Class OfficeRepository
             ' -1 marks that no counter was read. FncUpdate with this value skips the
             ' concurrency check in FncLockMyRec.
             Me.CNTER = -1
-            Me.KousinSiji = MasterDefinitions.defKousin.Skip
+            Me.KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 

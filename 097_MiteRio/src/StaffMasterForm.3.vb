@@ -115,7 +115,7 @@ Partial Public Class StaffMasterForm
                         .Cells(i, enmColumn.cgrMailPass).Value = Trim(m_tnData(i).MAIL_PASS).PadRight(100, " "c) 'メールパスワード
                     End If
                     .Cells(i, enmColumn.cgrSiyoKbn).Value = m_tnData(i).UseFlag '使用区分コード
-                    .Cells(i, enmColumn.cgrSiyokbnNm).Text = MasterDefinitions.GetValListNm(m_listSiyoKbn, m_tnData(i).UseFlag) '使用区分
+                    .Cells(i, enmColumn.cgrSiyokbnNm).Text = MstDef.GetValListNm(m_listSiyoKbn, m_tnData(i).UseFlag) '使用区分
                     .Cells(i, enmColumn.cgrSystemYmd).Value = m_tnData(i).RegisteredDate '作成年月日
                     .Cells(i, enmColumn.cgrUpdateYmd).Value = m_tnData(i).UpdatedDate '更新年月日
                     .Cells(i, enmColumn.cgrInpManCd).Text = m_tnData(i).INPMAN '作成者

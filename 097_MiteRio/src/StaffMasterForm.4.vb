@@ -200,7 +200,7 @@ Partial Public Class StaffMasterForm
                 ' looked up in m_listSiyoKbn, so the two columns start as a matched pair.
                 Dim wk As String = CStr(1)
                 .Cells(intRow, 13).Text = wk
-                .Cells(intRow, 14).Text = MasterDefinitions.GetValListNm(m_listSiyoKbn, wk)
+                .Cells(intRow, 14).Text = MstDef.GetValListNm(m_listSiyoKbn, wk)
 
                 .Cells(intRow, 18).Text = "0"       '更新回数
 
@@ -373,7 +373,7 @@ Partial Public Class StaffMasterForm
     Private Sub SetItiranCboListBuka(PI_Row As Integer, PI_Col As Integer)
         Dim strMsg As String = ""
 
-        Dim wkData As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim wkData As List(Of MstDef.gtypValList) = Nothing
         Dim i As Integer
 
         Try
@@ -426,7 +426,7 @@ Partial Public Class StaffMasterForm
     Private Sub SetItiranCboListTanto(PI_Row As Integer, PI_Col As Integer)
         Dim strMsg As String = ""
 
-        Dim wkData As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim wkData As List(Of MstDef.gtypValList) = Nothing
         Dim i As Integer
 
         Try

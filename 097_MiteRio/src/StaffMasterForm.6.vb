@@ -424,7 +424,7 @@ Partial Public Class StaffMasterForm
                         Else
 
                             'キーチェック
-                            lngFncRtn = MDL_M29_Main.m_clsTn.GetOneTanto(sheet.Cells(i, m_cdCol).Text, rec, strErrMsg, MasterDefinitions.defFindSiyoKbn.All)
+                            lngFncRtn = MDL_M29_Main.m_clsTn.GetOneTanto(sheet.Cells(i, m_cdCol).Text, rec, strErrMsg, MstDef.defFindSiyoKbn.All)
                             If lngFncRtn < 0 Then
                                 Exit Try
                             ElseIf lngFncRtn = 0 Then
@@ -540,13 +540,13 @@ Partial Public Class StaffMasterForm
                 'データが空で新規データの場合
                 If sheet.Cells(i, m_trkCol).Text = "" Then
                     If CBool(sheet.Cells(i, m_delCol).Value) = False Then 'データ削除フラグ
-                        oneRec.KousinSiji = MasterDefinitions.defKousin.Add
+                        oneRec.KousinSiji = MstDef.defKousin.Add
                     End If
                 Else                    'データが空でなく、既存データの場合
                     If CBool(sheet.Cells(i, m_delCol).Value) = True Then 'データ削除フラグ
-                        oneRec.KousinSiji = MasterDefinitions.defKousin.Del
+                        oneRec.KousinSiji = MstDef.defKousin.Del
                     ElseIf CInt(sheet.Cells(i, m_chgCol).Value) = 1 Then 'チェックフラグ立ってる場合
-                        oneRec.KousinSiji = MasterDefinitions.defKousin.Upd
+                        oneRec.KousinSiji = MstDef.defKousin.Upd
                     End If
                 End If
 
@@ -557,7 +557,7 @@ Partial Public Class StaffMasterForm
                     oneRec.Code = sheet.Cells(i, 2).Text
 
                     ' A Del record carries only the code.
-                    If oneRec.KousinSiji = MasterDefinitions.defKousin.Add Or oneRec.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If oneRec.KousinSiji = MstDef.defKousin.Add Or oneRec.KousinSiji = MstDef.defKousin.Upd Then
                         oneRec.Name = sheet.Cells(i, 3).Text
                         oneRec.Remark = sheet.Cells(i, 4).Text
                         oneRec.PRINT_MOJI1 = sheet.Cells(i, 5).Text
@@ -570,7 +570,7 @@ Partial Public Class StaffMasterForm
                         oneRec.UpdatedDate = ""
                         oneRec.INPMAN = FK01.gstrInpMan
                         ' CNTER from column 19 is sent only with updates.
-                        If oneRec.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If oneRec.KousinSiji = MstDef.defKousin.Upd Then
                             oneRec.CNTER = CInt(sheet.Cells(i, 19).Value)
                         End If
                     End If
@@ -647,19 +647,19 @@ Partial Public Class StaffMasterForm
                 WriteData = PI_WriteData(R)
 
                 Select Case WriteData.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ' The operation log line is written before the delete is attempted.
                         FK01.FK01_WriteOpeLog("登録", "削除, 事業所：" & WriteData.Code & " " & WriteData.Name)
                         intFncRtn = MDL_M29_Main.m_clsJg.FncDelete(WriteData.Code, False, PO_ErrMsg)
                         If intFncRtn <> C_OK Then Exit Try
 
-                    Case MasterDefinitions.defKousin.Add
+                    Case MstDef.defKousin.Add
                         FK01.FK01_WriteOpeLog("登録", "追加, 事業所：" & WriteData.Code & " " & WriteData.Name)
 
                         intFncRtn = MDL_M29_Main.m_clsJg.FncInsert(WriteData, False, PO_ErrMsg)
                         If intFncRtn <> C_OK Then Exit Try
 
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         FK01.FK01_WriteOpeLog("登録", "更新, 事業所：" & WriteData.Code & " " & WriteData.Name)
 
                         intFncRtn = MDL_M29_Main.m_clsJg.FncUpdate(WriteData, False, PO_ErrMsg)
@@ -724,13 +724,13 @@ Partial Public Class StaffMasterForm
                 'データが空で新規データの場合
                 If sheet.Cells(i, m_trkCol).Text = "" Then
                     If CBool(sheet.Cells(i, m_delCol).Value) = False Then 'データ削除フラグ
-                        oneRec.KousinSiji = MasterDefinitions.defKousin.Add
+                        oneRec.KousinSiji = MstDef.defKousin.Add
                     End If
                 Else                    'データが空でなく、既存データの場合
                     If CBool(sheet.Cells(i, m_delCol).Value) = True Then 'データ削除フラグ
-                        oneRec.KousinSiji = MasterDefinitions.defKousin.Del
+                        oneRec.KousinSiji = MstDef.defKousin.Del
                     ElseIf CInt(sheet.Cells(i, m_chgCol).Value) = 1 Then 'チェックフラグ立ってる場合
-                        oneRec.KousinSiji = MasterDefinitions.defKousin.Upd
+                        oneRec.KousinSiji = MstDef.defKousin.Upd
                     End If
                 End If
 
@@ -738,7 +738,7 @@ Partial Public Class StaffMasterForm
 
                     oneRec.Code = sheet.Cells(i, 4).Text
 
-                    If oneRec.KousinSiji = MasterDefinitions.defKousin.Add Or oneRec.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                    If oneRec.KousinSiji = MstDef.defKousin.Add Or oneRec.KousinSiji = MstDef.defKousin.Upd Then
                         oneRec.Name = sheet.Cells(i, 5).Text
                         oneRec.Remark = sheet.Cells(i, 6).Text
                         oneRec.BusinessCode = sheet.Cells(i, 2).Text
@@ -754,7 +754,7 @@ Partial Public Class StaffMasterForm
                         oneRec.RegisteredDate = ""
                         oneRec.UpdatedDate = ""
                         oneRec.INPMAN = FK01.gstrInpMan
-                        If oneRec.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If oneRec.KousinSiji = MstDef.defKousin.Upd Then
                             oneRec.CNTER = CInt(sheet.Cells(i, 14).Value)
                         End If
                     End If

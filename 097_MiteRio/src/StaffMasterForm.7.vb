@@ -41,17 +41,17 @@ Partial Public Class StaffMasterForm
                 rec = PI_WriteData(intIdx)
 
                 Select Case rec.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ' The log entry is written before the SQL call, so it is still recorded
                         ' when that call fails and the batch is rolled back.
                         FK01_WriteOpeLog("登録", "削除" & ", " & "部課：" & rec.Code & " " & rec.Name)
                         intSqlRtn = m_clsBk.FncDelete(rec.Code, False, PO_ErrMsg)
                         If intSqlRtn <> 0 Then Exit Try
-                    Case MasterDefinitions.defKousin.Add
+                    Case MstDef.defKousin.Add
                         FK01_WriteOpeLog("登録", "追加" & ", " & "部課：" & rec.Code & " " & rec.Name)
                         intSqlRtn = m_clsBk.FncInsert(rec, False, PO_ErrMsg)
                         If intSqlRtn <> 0 Then Exit Try
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         FK01_WriteOpeLog("登録", "更新" & ", " & "部課：" & rec.Code & " " & rec.Name)
                         intSqlRtn = m_clsBk.FncUpdate(rec, False, PO_ErrMsg)
                         If intSqlRtn <> 0 Then Exit Try
@@ -98,28 +98,28 @@ Partial Public Class StaffMasterForm
                     If .Cells(intRow, m_trkCol).Text = "" Then
                         '非表示じゃないとき
                         If CBool(.Cells(intRow, m_delCol).Value) = False Then
-                            rec.KousinSiji = MasterDefinitions.defKousin.Add
+                            rec.KousinSiji = MstDef.defKousin.Add
                         End If
                     Else
                         '削除のとき
                         If CBool(.Cells(intRow, m_delCol).Value) = True Then
-                            rec.KousinSiji = MasterDefinitions.defKousin.Del
+                            rec.KousinSiji = MstDef.defKousin.Del
                         Else
                             '更新のとき
                             If CInt(.Cells(intRow, m_chgCol).Value) = 1 Then
-                                rec.KousinSiji = MasterDefinitions.defKousin.Upd
+                                rec.KousinSiji = MstDef.defKousin.Upd
                             End If
                         End If
                     End If
 
                     '追加or更新
-                    If rec.KousinSiji <> MasterDefinitions.defKousin.Non Then
+                    If rec.KousinSiji <> MstDef.defKousin.Non Then
                         ' The code is read for every collected row, because delete needs only the
                         ' code.
                         rec.Code = .Cells(intRow, 4).Text
                         '追加or更新
-                        If rec.KousinSiji = MasterDefinitions.defKousin.Add Or _
-                           rec.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                        If rec.KousinSiji = MstDef.defKousin.Add Or _
+                           rec.KousinSiji = MstDef.defKousin.Upd Then
 
                             rec.Name = .Cells(intRow, 5).Text
                             rec.Remark = .Cells(intRow, 6).Text
@@ -150,7 +150,7 @@ Partial Public Class StaffMasterForm
                             rec.INPMAN = gstrInpMan
 
                             '更新のときは更新回数を設定
-                            If rec.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                            If rec.KousinSiji = MstDef.defKousin.Upd Then
                                 ' The update count is taken from the sheet only for updates. Adds
                                 ' leave it as Initialize set it.
                                 rec.CNTER = CInt(.Cells(intRow, 18).Value)
@@ -218,17 +218,17 @@ Partial Public Class StaffMasterForm
                 rec = PI_WriteData(intIdx)
 
                 Select Case rec.KousinSiji
-                    Case MasterDefinitions.defKousin.Del
+                    Case MstDef.defKousin.Del
                         ' The log entry is written before the SQL call, so it is still recorded
                         ' when that call fails and the batch is rolled back.
                         FK01_WriteOpeLog("登録", "削除" & ", " & "担当者：" & rec.Code & " " & rec.Name)
                         intSqlRtn = m_clsTn.FncDelete(rec.Code, False, PO_ErrMsg)
                         If intSqlRtn <> 0 Then Exit Try
-                    Case MasterDefinitions.defKousin.Add
+                    Case MstDef.defKousin.Add
                         FK01_WriteOpeLog("登録", "追加" & ", " & "担当者：" & rec.Code & " " & rec.Name)
                         intSqlRtn = m_clsTn.FncInsert(rec, False, PO_ErrMsg)
                         If intSqlRtn <> 0 Then Exit Try
-                    Case MasterDefinitions.defKousin.Upd
+                    Case MstDef.defKousin.Upd
                         FK01_WriteOpeLog("登録", "更新" & ", " & "担当者：" & rec.Code & " " & rec.Name)
                         intSqlRtn = m_clsTn.FncUpdate(rec, False, PO_ErrMsg)
                         If intSqlRtn <> 0 Then Exit Try
@@ -443,7 +443,7 @@ Partial Public Class StaffMasterForm
         With m_listSiyoKbn
             ' Cleared first, so calling this again does not add the two entries twice.
             .Clear()
-            Dim rec As MasterDefinitions.gtypValList
+            Dim rec As MstDef.gtypValList
             rec.value = "1"
             rec.nm = "使用する"
             .Add(rec)
@@ -458,8 +458,8 @@ Partial Public Class StaffMasterForm
         System.Diagnostics.Process.Start(gstrImgDirNm)
     End Sub
 
-    Private Sub CreateKoumokuList(ByVal PI_Taisyo As SheetKind, ByRef PO_KoumokuList As List(Of MasterDefinitions.gtypMstListKoumoku))
-        Dim rec As New MasterDefinitions.gtypMstListKoumoku
+    Private Sub CreateKoumokuList(ByVal PI_Taisyo As SheetKind, ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
+        Dim rec As New MstDef.gtypMstListKoumoku
 
         ' List order is the column order of the Excel output. The four common columns after the
         ' Select are appended to every sheet.
@@ -470,86 +470,86 @@ Partial Public Class StaffMasterForm
                     rec.Initialize()
                     rec.JpnColNm = "事業所コード"
                     rec.SqlColNm = "JIGYOU_CD"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "事業所名"
                     rec.SqlColNm = "JIGYOU_NM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "事業所略名"
                     rec.SqlColNm = "JIGYOU_RM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "印字文字１"
                     rec.SqlColNm = "PRINT_MOJI1"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "印字文字２"
                     rec.SqlColNm = "PRINT_MOJI2"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "印字文字３"
                     rec.SqlColNm = "PRINT_MOJI3"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "印字口座１"
                     rec.SqlColNm = "KOZA_NM_1"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "印字口座２"
                     rec.SqlColNm = "KOZA_NM_2"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "印字口座３"
                     rec.SqlColNm = "KOZA_NM_3"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "印字口座４"
                     rec.SqlColNm = "KOZA_NM_4"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                 Case SheetKind.Buka
                     rec.Initialize()
                     rec.JpnColNm = "事業所"
                     rec.SqlColNm = "JIGYOU_RM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "部課コード"
                     rec.SqlColNm = "BUKA_CD"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "部課名"
                     rec.SqlColNm = "BUKA_NM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "部課略名"
                     rec.SqlColNm = "BUKA_RM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     ' At most one department-link column is added: the first of the three m_canUse
@@ -558,21 +558,21 @@ Partial Public Class StaffMasterForm
                         rec.Initialize()
                         rec.JpnColNm = "弥生部門"
                         rec.SqlColNm = "YAYOI_BMN"
-                        rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         rec.checked = False
                         .Add(rec)
                     ElseIf m_canUseBugyo_i Then
                         rec.Initialize()
                         rec.JpnColNm = "奉行部門"
                         rec.SqlColNm = "BUGYO_BMN"
-                        rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         rec.checked = False
                         .Add(rec)
                     ElseIf m_canUseDaijin Then
                         rec.Initialize()
                         rec.JpnColNm = "大臣部門"
                         rec.SqlColNm = "DAIJIN_BMN"
-                        rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         rec.checked = False
                         .Add(rec)
                     End If
@@ -580,55 +580,55 @@ Partial Public Class StaffMasterForm
                     rec.Initialize()
                     rec.JpnColNm = "部課"
                     rec.SqlColNm = "BUKA_RM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "担当者コード"
                     rec.SqlColNm = "TAN_CD"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "担当者名"
                     rec.SqlColNm = "TAN_NM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "担当者略名"
                     rec.SqlColNm = "TAN_RM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "英字表記"
                     rec.SqlColNm = "ALPHA_NM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "サイン画面ファイル名"
                     rec.SqlColNm = "GAZO_FILE_NM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "メールアドレス"
                     rec.SqlColNm = "PASS"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "メールアカウント"
                     rec.SqlColNm = "PASS"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "使用区分"
                     rec.SqlColNm = "SIYO_KBN_NM"
-                    rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                    rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
             End Select
@@ -636,32 +636,32 @@ Partial Public Class StaffMasterForm
             rec.Initialize()
             rec.JpnColNm = "登録日時"
             rec.SqlColNm = "TRK_YMD"
-            rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            rec.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             rec.checked = False
             .Add(rec)
             rec.Initialize()
             rec.JpnColNm = "更新日時"
             rec.SqlColNm = "MNT_YMD"
-            rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            rec.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             rec.checked = False
             .Add(rec)
             rec.Initialize()
             rec.JpnColNm = "入力担当者コード"
             rec.SqlColNm = "INPMAN"
-            rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
             rec.checked = False
             .Add(rec)
             rec.Initialize()
             rec.JpnColNm = "更新回数"
             rec.SqlColNm = "CNTER"
-            rec.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            rec.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             rec.checked = False
             .Add(rec)
         End With
     End Sub
 
     '＜EXCEL出力処理＞
-    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), _
+    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), _
                                      ByRef PI_FileNm As String, _
                                      ByRef PO_ErrMsg As String) As Integer
         Dim dsData As DataSet = Nothing
@@ -714,7 +714,7 @@ Partial Public Class StaffMasterForm
                 sSheet1.Cells(intExcelRow, intCol + 1).Value = PI_OutList(intCol).JpnColNm
                 sSheet1.Column(intCol + 1).Style.Font.Name = "Meiryo UI"
                 'シートの表示形式
-                If PI_OutList(intCol).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(intCol).FormatStr <> "" Then
+                If PI_OutList(intCol).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(intCol).FormatStr <> "" Then
                     sSheet1.Column(intCol + 1).Style.Numberformat.Format = PI_OutList(intCol).FormatStr
                 Else
                     sSheet1.Column(intCol + 1).Style.Numberformat.Format = "@"
@@ -735,7 +735,7 @@ Partial Public Class StaffMasterForm
 
                     ' Numeric columns are written as Decimal, and null becomes 0. A non-numeric
                     ' value makes CDec throw, which ends the export with the error message.
-                    If PI_OutList(intCol).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(intCol).FormatStr <> "" Then
+                    If PI_OutList(intCol).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(intCol).FormatStr <> "" Then
                         If dRow.IsNull(strColNameSql) = False Then
                             sSheet1.Cells(intExcelRow, intCol + 1).Value = CDec(dRow.Item(strColNameSql))
                         Else

@@ -56,7 +56,7 @@ Partial Public Class StaffMasterForm
     ''' </summary>
     Private _tabRadioButtons() As RadioButton = New RadioButton(2) {}
     Private m_targetHjo As hjoCheck
-    Private m_List As List(Of MasterDefinitions.gtypMstListKoumoku) = New List(Of MasterDefinitions.gtypMstListKoumoku)
+    Private m_List As List(Of MstDef.gtypMstListKoumoku) = New List(Of MstDef.gtypMstListKoumoku)
 
 #End Region
 

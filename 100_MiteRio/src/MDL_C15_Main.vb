@@ -29,34 +29,34 @@ Module MDL_C15_Main
 
     Public m_kengenUpd As Boolean
 
-    Public m_listZeiSansyutu As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '消費税集計
-    Public m_listZeiKeisan As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '消費税計算
-    Public m_listKazeiUriCd As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '課税売上げコード
-    Public m_listKazeiSirCd As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '課税仕入れコード
-    Public m_listHikazeiUriCd As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '非課税売上げコード
-    Public m_listHikazeiSirCd As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '非課税仕入れコード
-    Public m_listInpTanKbn As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '入力単位区分
-    Public m_listYukoZaikoKbn As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '有効在庫区分
-    Public m_listTokhinTankaKbn As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '特定品単価区分
-    Public m_listSirhinTankaKbn As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '仕入品単価区分
-    Public m_listTanaSurKbn As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '棚卸処理区分
-    Public m_listTanaHou As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '提示棚卸方法
-    Public m_listCalcLastSirTnk As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) 'LAST仕入単価計算方法
-    Public m_listGenkaHou As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '原価集計方法
-    Public m_listZaikoKjn As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '在庫開始日基準
-    Public m_listZandakaDispKbn As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '残高表示区分
-    Public m_listKnskInitJigyou As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '科目設定初期表示(事業)
-    Public m_listKnskInitUriNounyu As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '科目設定初期表示(売上納入)
-    Public m_listKnskInitUriHin As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '科目設定初期表示(売上品)
-    Public m_listKnskInitSirChokuso As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '科目設定初期表示(仕入直送)
-    Public m_listKnskInitSirHin As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '科目設定初期表示(仕入品)
-    Public m_listMailSecurity As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) 'メールのセキュリティ
-    Public m_listSuruSinai As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) 'する/しない
-    Public m_listCheck3Type As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '3点チェックの警告区分
-    Public m_listFbNyukinFormat As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) 'FBデータ入金取込で出力するデータを指定する
-    Public m_listFbNyukinSearch As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) 'FBデータ入金取込で適切なレコードを選択出来ない場合
-    Public m_listSyosuKeta As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '小数点以下のの取扱区分
-    Public m_listPrdKaisoCount As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList) '原価集計で階層コードが段ずれ
+    Public m_listZeiSansyutu As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '消費税集計
+    Public m_listZeiKeisan As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '消費税計算
+    Public m_listKazeiUriCd As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '課税売上げコード
+    Public m_listKazeiSirCd As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '課税仕入れコード
+    Public m_listHikazeiUriCd As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '非課税売上げコード
+    Public m_listHikazeiSirCd As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '非課税仕入れコード
+    Public m_listInpTanKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '入力単位区分
+    Public m_listYukoZaikoKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '有効在庫区分
+    Public m_listTokhinTankaKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '特定品単価区分
+    Public m_listSirhinTankaKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '仕入品単価区分
+    Public m_listTanaSurKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '棚卸処理区分
+    Public m_listTanaHou As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '提示棚卸方法
+    Public m_listCalcLastSirTnk As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) 'LAST仕入単価計算方法
+    Public m_listGenkaHou As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '原価集計方法
+    Public m_listZaikoKjn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '在庫開始日基準
+    Public m_listZandakaDispKbn As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '残高表示区分
+    Public m_listKnskInitJigyou As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '科目設定初期表示(事業)
+    Public m_listKnskInitUriNounyu As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '科目設定初期表示(売上納入)
+    Public m_listKnskInitUriHin As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '科目設定初期表示(売上品)
+    Public m_listKnskInitSirChokuso As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '科目設定初期表示(仕入直送)
+    Public m_listKnskInitSirHin As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '科目設定初期表示(仕入品)
+    Public m_listMailSecurity As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) 'メールのセキュリティ
+    Public m_listSuruSinai As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) 'する/しない
+    Public m_listCheck3Type As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '3点チェックの警告区分
+    Public m_listFbNyukinFormat As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) 'FBデータ入金取込で出力するデータを指定する
+    Public m_listFbNyukinSearch As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) 'FBデータ入金取込で適切なレコードを選択出来ない場合
+    Public m_listSyosuKeta As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '小数点以下のの取扱区分
+    Public m_listPrdKaisoCount As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList) '原価集計で階層コードが段ずれ
     Public gcnnWebReportOp As Com01
 
     <STAThread()>

@@ -21,7 +21,7 @@ Partial Public Class OperationSettingsForm
     Private Sub SetItiranCboList(ByVal PI_UnyoKey As String, ByVal PI_Row As Integer)
         Dim strErrMsg As String = ""
         Dim i As Integer
-        Dim objList As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim objList As List(Of MstDef.gtypValList) = Nothing
 
         Try
             'コンボボックス要素クリア

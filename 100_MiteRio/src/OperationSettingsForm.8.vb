@@ -388,8 +388,8 @@ Partial Public Class OperationSettingsForm
         ' Each section points list at a shared list in MDL_C15_Main, then clears and refills it in
         ' place. The instance created here is never used, and other holders of those lists see the
         ' new contents. Entry order is the order the options appear.
-        Dim list As List(Of MasterDefinitions.gtypValList) = New List(Of MasterDefinitions.gtypValList)
-        Dim itm As MasterDefinitions.gtypValList
+        Dim list As List(Of MstDef.gtypValList) = New List(Of MstDef.gtypValList)
+        Dim itm As MstDef.gtypValList
 
         Dim errMsg As String = ""
 
@@ -687,7 +687,7 @@ Partial Public Class OperationSettingsForm
     ''' carries value in its Tag, which is what FncErrCheck reads back. An empty list leaves the
     ''' combo with no items.
     ''' </summary>
-    Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefinitions.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
+    Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
         Dim i As Integer
 
         PO_Cbo.Items.Clear()

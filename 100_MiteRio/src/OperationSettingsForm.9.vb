@@ -54,11 +54,11 @@ Partial Public Class OperationSettingsForm
                 ' is shown.
                 Case "ZEI_SANSYUTU"
                     '消費税算出方式
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listZeiSansyutu, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listZeiSansyutu, PI_UnyoVal)
 
                 Case "ZEI_KEISAN"
                     '消費税計算方法
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listZeiKeisan, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listZeiKeisan, PI_UnyoVal)
 
                 Case "TAX_LAST_LINE_NO"
                     '消費税明細行(最終行)
@@ -66,81 +66,81 @@ Partial Public Class OperationSettingsForm
 
                 Case "KAZEI_URI_CD"
                     '課税売上の消費税コード
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listKazeiUriCd, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listKazeiUriCd, PI_UnyoVal)
 
                 Case "KAZEI_SIR_CD"
                     '課税仕入の消費税コード
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listKazeiSirCd, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listKazeiSirCd, PI_UnyoVal)
 
                 Case "HIKZI_URI_CD"
                     '非課税売上の消費税コード
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listHikazeiUriCd, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listHikazeiUriCd, PI_UnyoVal)
 
                 Case "HIKZI_SIR_CD"
                     '非課税仕入の消費税コード
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listHikazeiSirCd, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listHikazeiSirCd, PI_UnyoVal)
 
                 Case "INP_TAN_KBN"
                     '入力担当１カラム
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listInpTanKbn, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listInpTanKbn, PI_UnyoVal)
 
                 Case "YUKOUZAIKO_KBN"
                     '有効在庫
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listYukoZaikoKbn, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listYukoZaikoKbn, PI_UnyoVal)
 
                 Case "TOKHIN_TANKA_KBN"
                     '得意先品別単価
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listTokhinTankaKbn, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listTokhinTankaKbn, PI_UnyoVal)
 
                 Case "SIRHIN_TANKA_KBN"
                     '仕入先品別単価
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listSirhinTankaKbn, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listSirhinTankaKbn, PI_UnyoVal)
 
                 Case "TANA_SUR_KBN"
                     '棚卸での数量計算
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listTanaSurKbn, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listTanaSurKbn, PI_UnyoVal)
 
                 Case "TANA_HOU"
                     '棚卸の品名出力方法
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listTanaHou, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listTanaHou, PI_UnyoVal)
 
                 Case "CALC_LAST_SIR_TNK"
                     '計算上の最終仕入単価
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listCalcLastSirTnk, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listCalcLastSirTnk, PI_UnyoVal)
 
                 Case "GENKA_HOU"
                     '原価方法
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listGenkaHou, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listGenkaHou, PI_UnyoVal)
 
                 Case "ZAIKO_KJN"
                     '在庫基準
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listZaikoKjn, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listZaikoKjn, PI_UnyoVal)
 
                 Case "KNSK_INIT_JIGYOU"
                     '検索初期値(事業所）
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listKnskInitJigyou, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listKnskInitJigyou, PI_UnyoVal)
 
                 Case "KNSK_INIT_URI_NOUNYU"
                     '検索初期値（売上納入先)
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listKnskInitUriNounyu, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listKnskInitUriNounyu, PI_UnyoVal)
 
                 Case "KNSK_INIT_URI_HIN"
                     '検索初期値（売上品目)
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listKnskInitUriHin, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listKnskInitUriHin, PI_UnyoVal)
 
                 Case "KNSK_INIT_SIR_CHOKUSO"
                     '検索初期値（仕入直送先分）
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listKnskInitSirChokuso, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listKnskInitSirChokuso, PI_UnyoVal)
 
                 Case "KNSK_INIT_SIR_HIN"
                     '検索初期値（仕入品目)
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listKnskInitSirHin, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listKnskInitSirHin, PI_UnyoVal)
 
                 ' Uses the same する/しない list as the USE_ group below. A change to that list changes
                 ' how all of these keys are shown.
                 Case "DENPYO_KENSAKU_INIT_ON"
                     '伝票区分の検索初期ON
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listSuruSinai, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listSuruSinai, PI_UnyoVal)
 
                 Case "USE_SOUKO",
                      "USE_IRISU_CASE",
@@ -162,7 +162,7 @@ Partial Public Class OperationSettingsForm
                      "USE_ZEIDENPYU",
                      "USE_GENKA_TO_TANKA"
                     '「する/しない」に対応するリスト取得
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listSuruSinai, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listSuruSinai, PI_UnyoVal)
 
                 ' These three check keys share the three-way check list, so they show the same set
                 ' of names.
@@ -170,14 +170,14 @@ Partial Public Class OperationSettingsForm
                      "CHECK_ZAIKO",
                      "CHECK_YOSINGAKU"
                     '3checkboxに対応するリスト取得
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listCheck3Type, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listCheck3Type, PI_UnyoVal)
 
                 ' The three decimal-place settings share one digit-count list.
                 Case "TANKA_SYOSU_DISP",
                      "SUR_SYOSU_DISP",
                      "JUR_SYOSU_DISP"
                     '小数桁数のリスト取得
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listSyosuKeta, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listSyosuKeta, PI_UnyoVal)
 
                 ' Master division titles are free text and are shown as stored, with no list
                 ' lookup.
@@ -212,7 +212,7 @@ Partial Public Class OperationSettingsForm
 
                 Case "MAIL_SECURITY"
                     'メールセキュリティ
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listMailSecurity, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listMailSecurity, PI_UnyoVal)
 
                 ' The port is shown as stored text, not checked as a number.
                 Case "PORT"
@@ -229,7 +229,7 @@ Partial Public Class OperationSettingsForm
 
                 ' The stored code is shown through its own list, like the other coded settings.
                 Case "PRD_KAISO_COUNT"
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listPrdKaisoCount, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listPrdKaisoCount, PI_UnyoVal)
 
                 ' These dates are shown with the same common date formatter as the start date.
                 Case "SEIQ_SIM_YMD",
@@ -245,16 +245,16 @@ Partial Public Class OperationSettingsForm
 
                 Case "FB_NYUKIN_FORMAT"
                     'フォーマット
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listFbNyukinFormat, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listFbNyukinFormat, PI_UnyoVal)
 
                 Case "FB_NYUKIN_SEARCH_SEQSK"
                     '検索順
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listFbNyukinSearch, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listFbNyukinSearch, PI_UnyoVal)
 
                 ' Also uses the shared する/しない list.
                 Case "FB_NYUKIN_TESURYO_AUTO"
                     '手数料(自動設定)
-                    PI_Sheet.Cells(PI_Row, 3).Text = MasterDefinitions.GetValListNm(MDL_C15_Main.m_listSuruSinai, PI_UnyoVal)
+                    PI_Sheet.Cells(PI_Row, 3).Text = MstDef.GetValListNm(MDL_C15_Main.m_listSuruSinai, PI_UnyoVal)
 
                 ' The fee boundaries are shown as stored, not formatted as amounts.
                 Case "FB_NYUKIN_TESURYO_MIN",

@@ -354,7 +354,7 @@ Public Class CLS_M50_Souko
             End If
 
             ' ↓使用区分
-            If .InUse <> MasterDefinitions.defFindSiyoKbn.All Then
+            If .InUse <> MstDef.defFindSiyoKbn.All Then
                 wSql = wSql & " SO.SIYO_KBN = " & CInt(.InUse) & " AND "
             End If
 
@@ -423,7 +423,7 @@ Public Class CLS_M50_Souko
     Public Function GetOneSouko(ByVal PI_Cd As String _
                              , ByRef PO_Data As gtypSouko _
                              , ByRef PO_ErrMsg As String _
-                             , Optional ByRef PI_SiyoKbn As MasterDefinitions.defFindSiyoKbn = MasterDefinitions.defFindSiyoKbn.All) As Integer
+                             , Optional ByRef PI_SiyoKbn As MstDef.defFindSiyoKbn = MstDef.defFindSiyoKbn.All) As Integer
 
         Dim wResult As Com01Def.Com01Err
         Dim wSql As String
@@ -1298,7 +1298,7 @@ Public Class CLS_M50_Souko
         Dim INPMAN As String            '入力者
         Dim CNTER As Integer            'カウンタ
 
-        Dim KousinSiji As MasterDefinitions.defKousin      '更新指示
+        Dim KousinSiji As MstDef.defKousin      '更新指示
 
         '変数/配列の初期化
         Public Sub Initialize()
@@ -1333,7 +1333,7 @@ Public Class CLS_M50_Souko
             ' the counter comparison".
             CNTER = -1  'DBの値と絶対不一致値をInit
 
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
 
         End Sub
     End Structure
@@ -1365,7 +1365,7 @@ Public Class CLS_M50_Souko
         Dim SalesStaffCode As String            '営業担当者コード
 
         Dim SoukoKbn As enmFindSoukoKbn         '倉庫区分
-        Dim InUse As MasterDefinitions.defFindSiyoKbn    '使用区分
+        Dim InUse As MstDef.defFindSiyoKbn    '使用区分
 
         ''' <summary>
         ''' Date bounds are compared as text with the stored dates, so they should be in a form
@@ -1410,7 +1410,7 @@ Public Class CLS_M50_Souko
             SalesStaffCode = ""
 
             SoukoKbn = enmFindSoukoKbn.All
-            InUse = MasterDefinitions.defFindSiyoKbn.All
+            InUse = MstDef.defFindSiyoKbn.All
 
             TrkDate1 = ""
             TrkDate2 = ""

@@ -1054,7 +1054,7 @@ Public Class CLS_M55_SirskTnk
         Public GTankaFl As String           '原単価区分 P:基本 K:重量
         Public AllHin As Boolean            '全商品表示                            '#10231_2020/12/11
         Public UseKakeRate As Boolean       '格上げレートの適用/非適用             '▼計量計算レートリリース_2016/02/07
-        Public HinSiyoKbn As MasterDefinitions.defFindSiyoKbn
+        Public HinSiyoKbn As MstDef.defFindSiyoKbn
         Public Junjo As Integer             '表示順序
 
         Public Sub Initialize()
@@ -1066,7 +1066,7 @@ Public Class CLS_M55_SirskTnk
             GTankaFl = "P"
             AllHin = False                                                          '#10231_2020/12/11
             UseKakeRate = True                                                      '▼計量計算レートリリース_2016/02/07
-            HinSiyoKbn = MasterDefinitions.defFindSiyoKbn.All
+            HinSiyoKbn = MstDef.defFindSiyoKbn.All
             Junjo = 0
         End Sub
     End Structure
@@ -1099,7 +1099,7 @@ Public Class CLS_M55_SirskTnk
         Public MNT_YMD As String
         Public INPMAN As String
         Public CNTER As Integer
-        Public KousinSiji As MasterDefinitions.defKousin
+        Public KousinSiji As MstDef.defKousin
 
         Public Sub Initialize()
             SIRSK_CD = ""
@@ -1127,7 +1127,7 @@ Public Class CLS_M55_SirskTnk
             ' -1 means no counter is known. FncLockMyRec then skips the comparison.
             CNTER = -1
             ' Skip is the default update instruction for a freshly initialised row.
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
     End Structure
 

@@ -42,7 +42,7 @@ Public Class ProductTypeRepository
         Public INPMAN As String                    '最終更新者
         Public CNTER As Integer             '更新カウンタ
         '以下は必要な場合に使用する項目
-        Public KousinSiji As MasterDefinitions.defKousin
+        Public KousinSiji As MstDef.defKousin
 
         ''' <summary>
         ''' Sets usage flags to SiyoOff, sort keys to 255, strings to empty and the counter to
@@ -72,7 +72,7 @@ Public Class ProductTypeRepository
             ' from Initialize and passed to FncUpdate is written without detecting concurrent
             ' changes. Records read from the table carry the stored counter instead.
             CNTER = -1
-            KousinSiji = MasterDefinitions.defKousin.Skip
+            KousinSiji = MstDef.defKousin.Skip
         End Sub
 
     End Structure

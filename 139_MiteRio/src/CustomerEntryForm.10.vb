@@ -300,7 +300,7 @@ Partial Public Class CustomerEntryForm
             If (lblMode.Text = "新規") Then
                 ' With All, customers of every use flag count, so a code held by any existing
                 ' record cannot be reused. A return of 0 means a record was found.
-                intRtn = cls.GetOneToksk(txtCd.Text, strMsgErr, MasterDefs.defFindSiyoKbn.All)
+                intRtn = cls.GetOneToksk(txtCd.Text, strMsgErr, MstDef.defFindSiyoKbn.All)
                 If intRtn < 0 Then
                     Exit Try
 

@@ -42,7 +42,7 @@ Partial Public Class CustomerEntryForm
             ' must accept Nothing for its event args.
             radSiyoOn_CheckedChanged(ForeignNoRadio, Nothing)
             '// ----- 使用区分 -----
-            UsageTypeCombo.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listSiyoKbn, 1)
+            UsageTypeCombo.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listSiyoKbn, 1)
             '// ----- 事業CD -----
             If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
                 ' The login business is preselected only when the system setting says so.
@@ -58,7 +58,7 @@ Partial Public Class CustomerEntryForm
             '// ----- 得意先分類 取引名 -----
             lblTanRm.Text = "" '値そのものは取得時にセット
             '// ----- 得意先種別 -----
-            cboTokskSyubetu.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTokskSyubetu, 0)
+            cboTokskSyubetu.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTokskSyubetu, 0)
             DistrictRemarkLabel.Text = "" '値そのものは取得時にセット
             '// ----- 親得意先 フラグ&コード&名称 -----
             ParentAccountCheck.Checked = False : ParentAccountCheck.Checked = True
@@ -80,20 +80,20 @@ Partial Public Class CustomerEntryForm
             '// ----- 消費税処理区分 &消費税端数処理区分, 金額端数処理区分 -----
             Select Case FK01.gunyZEI_KEISAN
                 Case FKDef.genmZeiKeisan.DenpyoUti
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 2)
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 2)
                 Case FKDef.genmZeiKeisan.DenpyoSoto
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 1)
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 1)
                 Case FKDef.genmZeiKeisan.DenMeisaiSoto
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 3)
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 3)
                 Case FKDef.genmZeiKeisan.Nasi
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 9)
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 9)
                 Case Else
-                    cboTaxProcFl.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 0)
+                    cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listTaxProcFl, 0)
             End Select
 
-            DeliveryPrintFlagCombo.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listNhnPrnFl, 1)
-            ClaimPrintFlagCombo.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listSekPrnFl, 1)
-            ForeignReceiptPrintFlagCombo.SelectedIndex = MasterDefs.GetValListIdx(MDL_M32_Main.m_listGaiJyuPrnFl, 1)
+            DeliveryPrintFlagCombo.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listNhnPrnFl, 1)
+            ClaimPrintFlagCombo.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listSekPrnFl, 1)
+            ForeignReceiptPrintFlagCombo.SelectedIndex = MstDef.GetValListIdx(MDL_M32_Main.m_listGaiJyuPrnFl, 1)
             '//<<得意先会計マスタ>>
             txtTkaKakeRate.Value = 100
             lblUnsouRm.Text = ""

@@ -40,7 +40,7 @@ Partial Public Class CustomerEntryForm
 
             ' A result of 15 means no record exists for this code, so the screen goes into add
             ' mode. Any negative result aborts the load.
-            rtn = m_clsToksk.GetOneToksk(txtCd.Text, strMSG, MasterDefs.defFindSiyoKbn.All)
+            rtn = m_clsToksk.GetOneToksk(txtCd.Text, strMSG, MstDef.defFindSiyoKbn.All)
             If rtn < 0 Then Exit Sub
 
             If rtn = 15 Then

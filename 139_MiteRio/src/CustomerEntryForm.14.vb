@@ -10,8 +10,8 @@ Partial Public Class CustomerEntryForm
     Private Sub MakeSentakuList()
         ' typVal is reused for every entry. Each Add takes the value and name assigned just before
         ' it.
-        Dim typVal As MasterDefs.gtypValList
-        Dim PL_List As List(Of MasterDefs.gtypValList)
+        Dim typVal As MstDef.gtypValList
+        Dim PL_List As List(Of MstDef.gtypValList)
 
         '** 外国フラグ **
         PL_List = m_listGaikokuFl
@@ -196,7 +196,7 @@ Partial Public Class CustomerEntryForm
     ''' --------------------------------------------------------------------------------
     ''' <param name="PI_List">(INP)値と名前のリスト</param>
     ''' <param name="PO_Cbo">(I/O)設定先のコントロール</param>
-    Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefs.gtypValList), _
+    Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList), _
                              ByRef PO_Cbo As Ctl_GcColorCombo)
         Dim intI As Integer
 

@@ -23,7 +23,7 @@ Partial Public Class CustomerEntryForm
             Dim MstToksk As New CLS_M32_Toksk(FK01.gcnnMain)
             ' When GetOneToksk returns True, the function leaves at once. Nothing has been copied
             ' at that point, and the result is still -255.
-            If MstToksk.GetOneToksk(PI_OyaCd, PO_ErrMsg, MasterDefs.defFindSiyoKbn.All) Then Exit Try
+            If MstToksk.GetOneToksk(PI_OyaCd, PO_ErrMsg, MstDef.defFindSiyoKbn.All) Then Exit Try
 
             ' -1 means copy into the edit fields. Any other value is taken as a row index in the
             ' active sheet.

@@ -61,7 +61,7 @@ Partial Public Class CustomerEntryForm
                 ' matching value list, so a changed default must stay a value that exists in that
                 ' list, or the name cell gets whatever GetValListNm returns for an unknown code.
                 .Cells(intRow, C_COL_GaikokuFl).Text = strDefVal '国内/海外区分コード
-                .Cells(intRow, C_COL_GaikokuFl_Nm).Text = MasterDefs.GetValListNm(m_listGaikokuFl, strDefVal) '国内/海外区分名
+                .Cells(intRow, C_COL_GaikokuFl_Nm).Text = MstDef.GetValListNm(m_listGaikokuFl, strDefVal) '国内/海外区分名
 
                 '通貨 規定値：日本円(JPY)
                 .Cells(intRow, C_COL_TUKA_CD).Text = DEF_TOKSK_TUKA_CD
@@ -73,12 +73,12 @@ Partial Public Class CustomerEntryForm
                 '得意先種別 規定値：0(非該当)
                 strDefVal = DEF_TOKSK_TSHBT
                 .Cells(intRow, C_COL_TSHBT).Text = strDefVal '得意先種別コード
-                .Cells(intRow, C_COL_TSHBT_Nm).Text = MasterDefs.GetValListNm(m_listTokskSyubetu, strDefVal) '得意先種別名
+                .Cells(intRow, C_COL_TSHBT_Nm).Text = MstDef.GetValListNm(m_listTokskSyubetu, strDefVal) '得意先種別名
 
                 '使用区分 規定値：1(使用する)
                 strDefVal = DEF_SIYO_FL_ENABLE
                 .Cells(intRow, C_COL_SIYO_FL_SKY).Text = strDefVal '使用区分コード
-                .Cells(intRow, C_COL_SIYO_FL_SKY_Nm).Text = MasterDefs.GetValListNm(m_listSeqSiyoKbn, strDefVal) '使用区分名
+                .Cells(intRow, C_COL_SIYO_FL_SKY_Nm).Text = MstDef.GetValListNm(m_listSeqSiyoKbn, strDefVal) '使用区分名
 
                 '入金グループ 規定値：なし(0)
                 .Cells(intRow, 32).Text = DEF_NYUKIN_GRP
@@ -127,22 +127,22 @@ Partial Public Class CustomerEntryForm
                         strDefVal = CStr(0)
                 End Select
                 .Cells(intRow, C_COL_TAX_PROC_FL).Text = strDefVal
-                .Cells(intRow, C_COL_TAX_PROC_FL_Nm).Text = MasterDefs.GetValListNm(m_listTaxProcFl, strDefVal)
+                .Cells(intRow, C_COL_TAX_PROC_FL_Nm).Text = MstDef.GetValListNm(m_listTaxProcFl, strDefVal)
 
                 '税端数区分 規定値：0(通常)
                 strDefVal = DEF_TAX_HSU_FL
                 .Cells(intRow, C_COL_TAX_HSU_FL).Text = strDefVal
-                .Cells(intRow, C_COL_TAX_HSU_FL_Nm).Text = MasterDefs.GetValListNm(m_listTaxHsuFl, strDefVal)
+                .Cells(intRow, C_COL_TAX_HSU_FL_Nm).Text = MstDef.GetValListNm(m_listTaxHsuFl, strDefVal)
 
                 '金額端数区分 規定値：0(通常)
                 strDefVal = DEF_KNG_HSU_FL
                 .Cells(intRow, C_COL_KNG_HSU_FL).Text = strDefVal
-                .Cells(intRow, C_COL_KNG_HSU_FL_Nm).Text = MasterDefs.GetValListNm(m_listKngHsuFl, strDefVal)
+                .Cells(intRow, C_COL_KNG_HSU_FL_Nm).Text = MstDef.GetValListNm(m_listKngHsuFl, strDefVal)
 
                 '単価種類 規定値：0(個別)
                 strDefVal = DEF_TANKA_SYURUI
                 .Cells(intRow, C_COL_TKA_SYURUI).Text = strDefVal
-                .Cells(intRow, C_COL_TKA_SYURUI_Nm).Text = MasterDefs.GetValListNm(m_listTkaSyurui, strDefVal)
+                .Cells(intRow, C_COL_TKA_SYURUI_Nm).Text = MstDef.GetValListNm(m_listTkaSyurui, strDefVal)
 
                 '単価掛率 規定値：100
                 .Cells(intRow, C_COL_TKA_KAKE_RATE).Value = 100
@@ -150,17 +150,17 @@ Partial Public Class CustomerEntryForm
                 '納品書種類 規定値：0(標準)=>1(１）
                 strDefVal = DEF_NHN_PRN_KBN
                 .Cells(intRow, C_COL_NHN_PRN_FL).Text = strDefVal
-                .Cells(intRow, C_COL_NHN_PRN_FL_Nm).Text = MasterDefs.GetValListNm(m_listNhnPrnFl, strDefVal)
+                .Cells(intRow, C_COL_NHN_PRN_FL_Nm).Text = MstDef.GetValListNm(m_listNhnPrnFl, strDefVal)
 
                 '請求書種類 規定値：0(非該当)=>1(１）
                 strDefVal = DEF_SEKY_PRN_KBN
                 .Cells(intRow, C_COL_SEKY_PRN_FL).Text = strDefVal
-                .Cells(intRow, C_COL_SEKY_PRN_FL_Nm).Text = MasterDefs.GetValListNm(m_listSekPrnFl, strDefVal)
+                .Cells(intRow, C_COL_SEKY_PRN_FL_Nm).Text = MstDef.GetValListNm(m_listSekPrnFl, strDefVal)
 
                 '手数料負担区分 規定値：0(先方)
                 strDefVal = DEF_TESYURYO_TNTKB
                 .Cells(intRow, C_COL_TESYURYO_TNTKB).Text = strDefVal
-                .Cells(intRow, C_COL_TESYURYO_TNTKB_Nm).Text = MasterDefs.GetValListNm(m_listTesuuryoFl, strDefVal)
+                .Cells(intRow, C_COL_TESYURYO_TNTKB_Nm).Text = MstDef.GetValListNm(m_listTesuuryoFl, strDefVal)
 
                 '手形サイト 規定値：0
                 .Cells(intRow, C_COL_TEGATA_SITE).Value = 0
@@ -168,7 +168,7 @@ Partial Public Class CustomerEntryForm
                 '使用区分 規定値：1(使用する)
                 strDefVal = DEF_SIYO_FL_ENABLE
                 .Cells(intRow, C_COL_SIYO_FL).Text = strDefVal '使用区分コード
-                .Cells(intRow, C_COL_SIYO_FL_Nm).Text = MasterDefs.GetValListNm(m_listSiyoKbn, strDefVal) '使用区分名
+                .Cells(intRow, C_COL_SIYO_FL_Nm).Text = MstDef.GetValListNm(m_listSiyoKbn, strDefVal) '使用区分名
 
                 'FB振替依頼 規定値：false
                 .Cells(intRow, C_COL_FB_HRK_KZA_DATA_SKS_FL).Value = False
@@ -178,12 +178,12 @@ Partial Public Class CustomerEntryForm
                 ' This is written through Value as the string "1", unlike the other code cells,
                 ' which use Text. The name cell is still looked up from the same "1".
                 .Cells(intRow, C_COL_JIDO_HIKI_KOZA_SITEI).Value = strDefVal '引落口座指定
-                .Cells(intRow, C_COL_JIDO_HIKI_KOZA_SITEI_Nm).Text = MasterDefs.GetValListNm(m_listJidoHikiKozaFl, strDefVal) '引落口座指定名
+                .Cells(intRow, C_COL_JIDO_HIKI_KOZA_SITEI_Nm).Text = MstDef.GetValListNm(m_listJidoHikiKozaFl, strDefVal) '引落口座指定名
 
                 '引落口座種別 規定値：1(普通)
                 strDefVal = DEF_JIDO_KOZA_SYUBETU
                 .Cells(intRow, C_COL_JIDO_KOZA_SYU).Value = strDefVal '引落口座種別コード
-                .Cells(intRow, C_COL_JIDO_KOZA_SYU_Nm).Text = MasterDefs.GetValListNm(m_listJidoKozaSyu, strDefVal) '引落口座種別
+                .Cells(intRow, C_COL_JIDO_KOZA_SYU_Nm).Text = MstDef.GetValListNm(m_listJidoKozaSyu, strDefVal) '引落口座種別
 
                 '最終請求締切日/最終請求確定日 規定値：なし
                 .Cells(intRow, C_COL_SEQ_SIME_YMD).Text = CreateSeiqSimString("", C_FGN_DISPKBN_NONE)
@@ -204,15 +204,15 @@ Partial Public Class CustomerEntryForm
 
                 '税処理区分
                 .Cells(intRow, C_COL_TAX_PROC_FL).Text = CStr(typTokskWk.TAX_PROC_FL)
-                .Cells(intRow, C_COL_TAX_PROC_FL_Nm).Text = MasterDefs.GetValListNm(m_listTaxProcFl, typTokskWk.TAX_PROC_FL)
+                .Cells(intRow, C_COL_TAX_PROC_FL_Nm).Text = MstDef.GetValListNm(m_listTaxProcFl, typTokskWk.TAX_PROC_FL)
 
                 '税端数区分
                 .Cells(intRow, C_COL_TAX_HSU_FL).Text = CStr(typTokskWk.TAX_HSU_FL)
-                .Cells(intRow, C_COL_TAX_HSU_FL_Nm).Text = MasterDefs.GetValListNm(m_listTaxHsuFl, typTokskWk.TAX_HSU_FL)
+                .Cells(intRow, C_COL_TAX_HSU_FL_Nm).Text = MstDef.GetValListNm(m_listTaxHsuFl, typTokskWk.TAX_HSU_FL)
 
                 '金額端数区分
                 .Cells(intRow, C_COL_KNG_HSU_FL).Text = CStr(typTokskWk.KNG_HSU_FL)
-                .Cells(intRow, C_COL_KNG_HSU_FL_Nm).Text = MasterDefs.GetValListNm(m_listKngHsuFl, typTokskWk.KNG_HSU_FL)
+                .Cells(intRow, C_COL_KNG_HSU_FL_Nm).Text = MstDef.GetValListNm(m_listKngHsuFl, typTokskWk.KNG_HSU_FL)
 
 
                 '行のセルロック設定

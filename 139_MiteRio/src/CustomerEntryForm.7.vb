@@ -560,7 +560,7 @@ Partial Public Class CustomerEntryForm
         Dim stackFrame As System.Diagnostics.StackFrame = Nothing
         Dim ii As Integer
 
-        Dim lstValLst As List(Of MasterDefs.gtypValList) = Nothing
+        Dim lstValLst As List(Of MstDef.gtypValList) = Nothing
 
         Try
             m_curCol = PI_Col

@@ -77,7 +77,7 @@ Partial Public Class CustomerEntryForm
                 ' keep adding onto the previous search's values.
                 .Initialize()
 
-                .SiyoKbn = MasterDefs.defFindSiyoKbn.All
+                .SiyoKbn = MstDef.defFindSiyoKbn.All
 
                 '締め区分
                 If chkFindSimeTuki.Checked = True Then
@@ -239,7 +239,7 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.ForeignFlag).Text = Me.m_tokskData(intRowIdx).GAIKOKU_FL
                         ' Coded values are kept raw in one column, and their list name is shown in
                         ' the next column through GetValListNm.
-                        .Cells(intRowIdx, enmCol.GaikokuFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listGaikokuFl, Me.m_tokskData(intRowIdx).GAIKOKU_FL)
+                        .Cells(intRowIdx, enmCol.GaikokuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGaikokuFl, Me.m_tokskData(intRowIdx).GAIKOKU_FL)
                         .Cells(intRowIdx, enmCol.TukaCd).Text = Trim(Me.m_tokskData(intRowIdx).TUKA_CD)
                         .Cells(intRowIdx, enmCol.PostNo).Text = Trim(Me.m_tokskData(intRowIdx).POST_NO)
                         .Cells(intRowIdx, enmCol.Adr1).Text = Trim(Me.m_tokskData(intRowIdx).ADR1)
@@ -273,11 +273,11 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.EigTntCd).Text = Trim(Me.m_tokskData(intRowIdx).EIG_TNT_CD)
                         .Cells(intRowIdx, enmCol.EigTntRm).Text = Trim(Me.m_tokskData(intRowIdx).EIG_TNT_RM)
                         .Cells(intRowIdx, enmCol.TokskSyubetu).Text = Me.m_tokskData(intRowIdx).TOKSK_SYUBETU
-                        .Cells(intRowIdx, enmCol.TokskSyubetuNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, Me.m_tokskData(intRowIdx).TOKSK_SYUBETU)
+                        .Cells(intRowIdx, enmCol.TokskSyubetuNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, Me.m_tokskData(intRowIdx).TOKSK_SYUBETU)
                         .Cells(intRowIdx, enmCol.RegionCode).Text = Trim(Me.m_tokskData(intRowIdx).TIKU_CD)
                         .Cells(intRowIdx, enmCol.TikuNm).Text = Trim(Me.m_tokskData(intRowIdx).TIKU_NM)
                         .Cells(intRowIdx, enmCol.OyaFl).Text = Me.m_tokskData(intRowIdx).OYA_FL
-                        .Cells(intRowIdx, enmCol.OyaFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, Me.m_tokskData(intRowIdx).OYA_FL)
+                        .Cells(intRowIdx, enmCol.OyaFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, Me.m_tokskData(intRowIdx).OYA_FL)
                         .Cells(intRowIdx, enmCol.SequenceCode).Text = Trim(Me.m_tokskData(intRowIdx).SEQSK_CD)
                         .Cells(intRowIdx, enmCol.NyukinGrpKbn).Text = Trim(Me.m_tokskData(intRowIdx).NYUKIN_GRP_KBN)
 
@@ -312,27 +312,27 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.YsnRDay).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_R_DAY))
                         .Cells(intRowIdx, enmCol.YsnRGak).Value = Me.m_tokskData(intRowIdx).YSN_R_GAK
                         .Cells(intRowIdx, enmCol.TaxProcFl).Text = Me.m_tokskData(intRowIdx).TAX_PROC_FL
-                        .Cells(intRowIdx, enmCol.TaxProcFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listTaxProcFl, Me.m_tokskData(intRowIdx).TAX_PROC_FL)
+                        .Cells(intRowIdx, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxProcFl, Me.m_tokskData(intRowIdx).TAX_PROC_FL)
                         .Cells(intRowIdx, enmCol.TaxHsuFl).Text = Me.m_tokskData(intRowIdx).TAX_HSU_FL
-                        .Cells(intRowIdx, enmCol.TaxHsuFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, Me.m_tokskData(intRowIdx).TAX_HSU_FL)
+                        .Cells(intRowIdx, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, Me.m_tokskData(intRowIdx).TAX_HSU_FL)
                         .Cells(intRowIdx, enmCol.KngHsuFl).Text = Me.m_tokskData(intRowIdx).KNG_HSU_FL
-                        .Cells(intRowIdx, enmCol.KngHsuFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listKngHsuFl, Me.m_tokskData(intRowIdx).KNG_HSU_FL)
+                        .Cells(intRowIdx, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKngHsuFl, Me.m_tokskData(intRowIdx).KNG_HSU_FL)
                         .Cells(intRowIdx, enmCol.TkaSyurui).Text = Me.m_tokskData(intRowIdx).TKA_SYURUI
-                        .Cells(intRowIdx, enmCol.TkaSyuruiNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listTkaSyurui, Me.m_tokskData(intRowIdx).TKA_SYURUI)
+                        .Cells(intRowIdx, enmCol.TkaSyuruiNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyurui, Me.m_tokskData(intRowIdx).TKA_SYURUI)
                         .Cells(intRowIdx, enmCol.TkaKakeRate).Value = Me.m_tokskData(intRowIdx).TKA_KAKE_RATE
                         .Cells(intRowIdx, enmCol.Gotantou).Text = Trim(Me.m_tokskData(intRowIdx).GOTANTOU)
                         .Cells(intRowIdx, enmCol.NhnPrnFl).Text = Me.m_tokskData(intRowIdx).NHN_PRN_FL
-                        .Cells(intRowIdx, enmCol.NhnPrnFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, Me.m_tokskData(intRowIdx).NHN_PRN_FL)
+                        .Cells(intRowIdx, enmCol.NhnPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, Me.m_tokskData(intRowIdx).NHN_PRN_FL)
                         .Cells(intRowIdx, enmCol.SekPrnFl).Text = Me.m_tokskData(intRowIdx).SEK_PRN_FL
-                        .Cells(intRowIdx, enmCol.SekPrnFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listSekPrnFl, Me.m_tokskData(intRowIdx).SEK_PRN_FL)
+                        .Cells(intRowIdx, enmCol.SekPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSekPrnFl, Me.m_tokskData(intRowIdx).SEK_PRN_FL)
 
-                        .Cells(intRowIdx, enmCol.GaiJyuPrnFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listGaiJyuPrnFl, Me.m_tokskData(intRowIdx).GAI_JYU_PRN_FL)
+                        .Cells(intRowIdx, enmCol.GaiJyuPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGaiJyuPrnFl, Me.m_tokskData(intRowIdx).GAI_JYU_PRN_FL)
                         .Cells(intRowIdx, enmCol.UnsouCd).Text = Trim(Me.m_tokskData(intRowIdx).UNSOU_CD)
                         .Cells(intRowIdx, enmCol.UnsouNm).Text = Trim(Me.m_tokskData(intRowIdx).UNSOU_NM)
                         .Cells(intRowIdx, enmCol.SoufuCd).Text = Trim(Me.m_tokskData(intRowIdx).SOUFU_CD)
                         .Cells(intRowIdx, enmCol.SoufuRm).Text = Trim(Me.m_tokskData(intRowIdx).SOUFU_RM)
                         .Cells(intRowIdx, enmCol.TesuuryoFl).Text = Me.m_tokskData(intRowIdx).TESUURYO_FL
-                        .Cells(intRowIdx, enmCol.TesuuryoFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listTesuuryoFl, Me.m_tokskData(intRowIdx).TESUURYO_FL)
+                        .Cells(intRowIdx, enmCol.TesuuryoFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTesuuryoFl, Me.m_tokskData(intRowIdx).TESUURYO_FL)
                         .Cells(intRowIdx, enmCol.TegataSite).Value = Me.m_tokskData(intRowIdx).TEGATA_SITE
                         .Cells(intRowIdx, enmCol.KozaCd).Text = Trim(Me.m_tokskData(intRowIdx).KOZA_CD)
                         .Cells(intRowIdx, enmCol.KozaNm).Text = Trim(Me.m_tokskData(intRowIdx).KOZA_NM)
@@ -341,20 +341,20 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.IraininNm).Text = Trim(Me.m_tokskData(intRowIdx).IRAININ_NM)
                         .Cells(intRowIdx, enmCol.JidoHikiYouhi).Value = Me.m_tokskData(intRowIdx).JIDO_HIKI_YOUHI
                         .Cells(intRowIdx, enmCol.JidoHikiKozaFl).Value = Me.m_tokskData(intRowIdx).JIDO_HIKI_KOZA_FL
-                        .Cells(intRowIdx, enmCol.JidoHikiKozaFlNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(intRowIdx).JIDO_HIKI_KOZA_FL)
+                        .Cells(intRowIdx, enmCol.JidoHikiKozaFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(intRowIdx).JIDO_HIKI_KOZA_FL)
                         .Cells(intRowIdx, enmCol.JidoBankCd).Text = Me.m_tokskData(intRowIdx).JIDO_BANK_CD.Trim
                         .Cells(intRowIdx, enmCol.JidoBankNm).Text = Me.m_tokskData(intRowIdx).JIDO_BANK_NM.Trim
                         .Cells(intRowIdx, enmCol.JidoSitenCd).Text = Me.m_tokskData(intRowIdx).JIDO_SITEN_CD.Trim
                         .Cells(intRowIdx, enmCol.JidoSitenNm).Text = Me.m_tokskData(intRowIdx).JIDO_SITEN_NM.Trim
                         .Cells(intRowIdx, enmCol.JidoKozaSyu).Text = Me.m_tokskData(intRowIdx).JIDO_KOZA_SYU
-                        .Cells(intRowIdx, enmCol.JidoKozaSyuNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listJidoKozaSyu, Me.m_tokskData(intRowIdx).JIDO_KOZA_SYU)
+                        .Cells(intRowIdx, enmCol.JidoKozaSyuNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoKozaSyu, Me.m_tokskData(intRowIdx).JIDO_KOZA_SYU)
                         .Cells(intRowIdx, enmCol.JidoKozaNo).Text = Me.m_tokskData(intRowIdx).JIDO_KOZA_NO.Trim
                         .Cells(intRowIdx, enmCol.JidoMeigi).Text = Me.m_tokskData(intRowIdx).JIDO_MEIGI.Trim
                         .Cells(intRowIdx, enmCol.YayoiHjo).Text = Me.m_tokskData(intRowIdx).YAYOI_HJO
                         .Cells(intRowIdx, enmCol.BugyoTorisk).Text = Trim(Me.m_tokskData(intRowIdx).BUGYO_TORISK)
                         .Cells(intRowIdx, enmCol.DaijinHjo).Text = Me.m_tokskData(intRowIdx).DAIJIN_HJO
                         .Cells(intRowIdx, enmCol.UsageType).Text = Me.m_tokskData(intRowIdx).SIYO_KBN
-                        .Cells(intRowIdx, enmCol.SiyoKbnNm).Text = MasterDefs.GetValListNm(MDL_M32_Main.m_listSiyoKbn, Me.m_tokskData(intRowIdx).SIYO_KBN)
+                        .Cells(intRowIdx, enmCol.SiyoKbnNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSiyoKbn, Me.m_tokskData(intRowIdx).SIYO_KBN)
                         .Cells(intRowIdx, enmCol.SeiqSimYm).Text = CreateSeiqSimString(Me.m_tokskData(intRowIdx).SEIQ_SIM_YMD, Me.m_tokskData(intRowIdx).SEIQ_FL)
                         .Cells(intRowIdx, enmCol.SeiqKakuteiYmd).Text = CreateSeiqKakuteiString(Me.m_tokskData(intRowIdx).SEIQ_KAKUTEI_YMD)
                         .Cells(intRowIdx, enmCol.TrkYmd).Text = Me.m_tokskData(intRowIdx).TRK_YMD

@@ -405,7 +405,7 @@ Partial Public Class CustomerEntryForm
                             End If
 
                             '登録済みデータと重複チェック
-                            intResult = clsToksk.GetOneToksk(.Cells(intIdxRow, m_cdCol).Text, strErrMsg, MasterDefs.defFindSiyoKbn.All)
+                            intResult = clsToksk.GetOneToksk(.Cells(intIdxRow, m_cdCol).Text, strErrMsg, MstDef.defFindSiyoKbn.All)
                             ' GetOneToksk returning 0 means the code was found among customers of
                             ' every usage status. A negative result is a lookup failure and exits
                             ' with its own message and no cell focus.

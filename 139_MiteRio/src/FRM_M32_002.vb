@@ -339,9 +339,9 @@ Public Class FRM_M32_002
                     .Cell("**本決算回収方法名", 0, InsRow).Value = WkList_Toksk(r).HONKET_KAISYU_NM
                     ' Coded fields go through GetValListNm with the code as a string, each against
                     ' the list for its own field.
-                    .Cell("**手数料負担区分", 0, InsRow).Value = MasterDefs.GetValListNm(m_listTesuuryoFl, CStr(WkList_Toksk(r).TESUURYO_FL))
+                    .Cell("**手数料負担区分", 0, InsRow).Value = MstDef.GetValListNm(m_listTesuuryoFl, CStr(WkList_Toksk(r).TESUURYO_FL))
                     .Cell("**手形サイト", 0, InsRow).Value = WkList_Toksk(r).TEGATA_SITE
-                    .Cell("**納品書種類", 0, InsRow).Value = MasterDefs.GetValListNm(m_listNhnPrnFl, CStr(WkList_Toksk(r).NHN_PRN_FL))
+                    .Cell("**納品書種類", 0, InsRow).Value = MstDef.GetValListNm(m_listNhnPrnFl, CStr(WkList_Toksk(r).NHN_PRN_FL))
 
                     '運送会社コード(2018/3/19追加)
                     .Cell("**運送会社コード", 0, InsRow).Value = WkList_Toksk(r).UNSOU_CD
@@ -352,17 +352,17 @@ Public Class FRM_M32_002
                     .Cell("**送付元コード", 0, InsRow).Value = WkList_Toksk(r).SOUFU_CD      'SOUFU_CD 送付元処理修正_20150513
                     .Cell("**送付元略名", 0, InsRow).Value = WkList_Toksk(r).SOUFU_RM        'SOUFU_RM 送付元処理修正_20150513
 
-                    .Cell("**請求書種類", 0, InsRow).Value = MasterDefs.GetValListNm(m_listSekPrnFl, CStr(WkList_Toksk(r).SEK_PRN_FL))
-                    .Cell("**海外文書(受注)", 0, InsRow).Value = MasterDefs.GetValListNm(m_listGaiJyuPrnFl, CStr(WkList_Toksk(r).GAI_JYU_PRN_FL))
+                    .Cell("**請求書種類", 0, InsRow).Value = MstDef.GetValListNm(m_listSekPrnFl, CStr(WkList_Toksk(r).SEK_PRN_FL))
+                    .Cell("**海外文書(受注)", 0, InsRow).Value = MstDef.GetValListNm(m_listGaiJyuPrnFl, CStr(WkList_Toksk(r).GAI_JYU_PRN_FL))
 
-                    .Cell("**得意先種別", 0, InsRow).Value = MasterDefs.GetValListNm(m_listTokskSyubetu, CStr(WkList_Toksk(r).TOKSK_SYUBETU))
+                    .Cell("**得意先種別", 0, InsRow).Value = MstDef.GetValListNm(m_listTokskSyubetu, CStr(WkList_Toksk(r).TOKSK_SYUBETU))
                     .Cell("**得意先区分１", 0, InsRow).Value = WkList_Toksk(r).TOKSK_KBN1
                     .Cell("**得意先区分２", 0, InsRow).Value = WkList_Toksk(r).TOKSK_KBN2
                     .Cell("**得意先区分３", 0, InsRow).Value = WkList_Toksk(r).TOKSK_KBN3
                     .Cell("**得意先区分４", 0, InsRow).Value = WkList_Toksk(r).TOKSK_KBN4
                     .Cell("**得意先区分５", 0, InsRow).Value = WkList_Toksk(r).TOKSK_KBN5
 
-                    .Cell("**金額端数区分", 0, InsRow).Value = MasterDefs.GetValListNm(m_listKngHsuFl, CStr(WkList_Toksk(r).KNG_HSU_FL))
+                    .Cell("**金額端数区分", 0, InsRow).Value = MstDef.GetValListNm(m_listKngHsuFl, CStr(WkList_Toksk(r).KNG_HSU_FL))
                     .Cell("**事業所コード", 0, InsRow).Value = WkList_Toksk(r).JIGYOU_CD
                     .Cell("**事業所略名", 0, InsRow).Value = WkList_Toksk(r).JIGYOU_RM
                     .Cell("**営業担当者コード", 0, InsRow).Value = WkList_Toksk(r).EIG_TNT_CD
@@ -382,10 +382,10 @@ Public Class FRM_M32_002
                     .Cell("**請求先コード", 0, InsRow).Value = WkList_Toksk(r).SEQSK_CD
                     .Cell("**請求先略名", 0, InsRow).Value = WkList_Toksk(r).SEQSK_RM
                     .Cell("**入金グループ", 0, InsRow).Value = WkList_Toksk(r).NYUKIN_GRP_KBN
-                    .Cell("**単価種類", 0, InsRow).Value = MasterDefs.GetValListNm(m_listTkaSyurui, CStr(WkList_Toksk(r).TKA_SYURUI))
+                    .Cell("**単価種類", 0, InsRow).Value = MstDef.GetValListNm(m_listTkaSyurui, CStr(WkList_Toksk(r).TKA_SYURUI))
                     .Cell("**単価掛率", 0, InsRow).Value = WkList_Toksk(r).TKA_KAKE_RATE
-                    .Cell("**税処理区分", 0, InsRow).Value = MasterDefs.GetValListNm(m_listTaxProcFl, CStr(WkList_Toksk(r).TAX_PROC_FL))
-                    .Cell("**税端数区分", 0, InsRow).Value = MasterDefs.GetValListNm(m_listTaxHsuFl, CStr(WkList_Toksk(r).TAX_HSU_FL))
+                    .Cell("**税処理区分", 0, InsRow).Value = MstDef.GetValListNm(m_listTaxProcFl, CStr(WkList_Toksk(r).TAX_PROC_FL))
+                    .Cell("**税端数区分", 0, InsRow).Value = MstDef.GetValListNm(m_listTaxHsuFl, CStr(WkList_Toksk(r).TAX_HSU_FL))
                     .Cell("**口座コード", 0, InsRow).Value = WkList_Toksk(r).KOZA_CD
                     .Cell("**口座名", 0, InsRow).Value = WkList_Toksk(r).KOZA_NM
                     .Cell("**相殺仕入先コード", 0, InsRow).Value = WkList_Toksk(r).SOUSAI_SIRSK_CD
@@ -393,12 +393,12 @@ Public Class FRM_M32_002
                     .Cell("**振込依頼人名", 0, InsRow).Value = WkList_Toksk(r).IRAININ_NM
                     ' A value of 1 prints する. Any other value, including 0, prints しない.
                     .Cell("**FB振替依頼", 0, InsRow).Value = If(WkList_Toksk(r).JIDO_HIKI_YOUHI = 1, "する", "しない")
-                    .Cell("**引落口座指定", 0, InsRow).Value = MasterDefs.GetValListNm(m_listJidoHikiKozaFl, CStr(WkList_Toksk(r).JIDO_HIKI_KOZA_FL))
+                    .Cell("**引落口座指定", 0, InsRow).Value = MstDef.GetValListNm(m_listJidoHikiKozaFl, CStr(WkList_Toksk(r).JIDO_HIKI_KOZA_FL))
                     .Cell("**引落銀行コード", 0, InsRow).Value = WkList_Toksk(r).JIDO_BANK_CD
                     .Cell("**引落銀行名", 0, InsRow).Value = WkList_Toksk(r).JIDO_BANK_NM
                     .Cell("**引落支店コード", 0, InsRow).Value = WkList_Toksk(r).JIDO_SITEN_CD
                     .Cell("**引落支店名", 0, InsRow).Value = WkList_Toksk(r).JIDO_SITEN_NM
-                    .Cell("**引落口座種別", 0, InsRow).Value = MasterDefs.GetValListNm(m_listJidoKozaSyu, CStr(WkList_Toksk(r).JIDO_KOZA_SYU))
+                    .Cell("**引落口座種別", 0, InsRow).Value = MstDef.GetValListNm(m_listJidoKozaSyu, CStr(WkList_Toksk(r).JIDO_KOZA_SYU))
                     .Cell("**引落口座番号", 0, InsRow).Value = WkList_Toksk(r).JIDO_KOZA_NO
                     .Cell("**引落口座名義", 0, InsRow).Value = WkList_Toksk(r).JIDO_MEIGI
                     .Cell("**通貨コード", 0, InsRow).Value = WkList_Toksk(r).TUKA_CD
@@ -506,7 +506,7 @@ Public Class FRM_M32_002
             ' The usage filter is set only when the box is checked. When unchecked, it stays as
             ' Initialize leaves it.
             If chkSiyoKbn.Checked Then
-                .m_Joken.SiyoKbn = MasterDefs.defFindSiyoKbn.SiyoOn
+                .m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.SiyoOn
             End If
         End With
     End Sub
@@ -599,10 +599,10 @@ Public Class FRM_M32_002
 
             If (CType(sender, Control)).Name = "btnExcel" Then
                 '出力ファイル確認ダイアログ表示
-                obj_FRM_FK09_001 = New FRM_FK09_001(MasterDefs.defMstOutListType.Excel, "得意先")
+                obj_FRM_FK09_001 = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "得意先")
             Else
                 '出力ファイル確認ダイアログ表示
-                obj_FRM_FK09_001 = New FRM_FK09_001(MasterDefs.defMstOutListType.Text, "得意先")
+                obj_FRM_FK09_001 = New FRM_FK09_001(MstDef.defMstOutListType.Text, "得意先")
             End If
 
             '出力列の初期生成を行う
@@ -677,9 +677,9 @@ Public Class FRM_M32_002
     ''' </summary>
     ''' <param name="PO_KoumokuList">出力データリスト</param>
     ''' <remarks></remarks>
-    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MasterDefs.gtypMstListKoumoku))
-        Dim T As MasterDefs.gtypMstListKoumoku
-        T = New MasterDefs.gtypMstListKoumoku
+    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
+        Dim T As MstDef.gtypMstListKoumoku
+        T = New MstDef.gtypMstListKoumoku
         With PO_KoumokuList
             ' The list is rebuilt on every export, and its order is the column order of the output
             ' file. Every column starts unchecked.
@@ -691,7 +691,7 @@ Public Class FRM_M32_002
             ' MakeExcel_Direct. Renaming an entry here changes how its values are converted.
             T.JpnColNm = "得意先コード"
             T.SqlColNm = "TOKSK_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -699,7 +699,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先名１"
             T.SqlColNm = "TOKSK_NM1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -707,7 +707,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先名２"
             T.SqlColNm = "TOKSK_NM2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -715,7 +715,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "敬称"
             T.SqlColNm = "KEISYO_NM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -723,7 +723,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先略名"
             T.SqlColNm = "TOKSK_RM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -731,7 +731,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先ｶﾅ名"
             T.SqlColNm = "TOKSK_KM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -739,7 +739,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "郵便番号"
             T.SqlColNm = "POST_NO"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -747,7 +747,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "住所１"
             T.SqlColNm = "ADR1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -755,7 +755,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "住所２"
             T.SqlColNm = "ADR2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -766,7 +766,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "住所３"
                 T.SqlColNm = "ADR3"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -774,7 +774,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "住所４"
                 T.SqlColNm = "ADR4"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -783,7 +783,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "電話番号"
             T.SqlColNm = "TELNO"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -791,7 +791,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "FAX"
             T.SqlColNm = "FAXNO"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -799,7 +799,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "メール"
             T.SqlColNm = "MAIL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -807,7 +807,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "URL"
             T.SqlColNm = "URL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -815,7 +815,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "先方担当者"
             T.SqlColNm = "GOTANTOU"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -823,7 +823,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "備考"
             T.SqlColNm = "BIKOU"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -831,7 +831,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "備考2"
             T.SqlColNm = "BIKOU2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -839,7 +839,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "備考3"
             T.SqlColNm = "BIKOU3"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -847,7 +847,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先区分１"
             T.SqlColNm = "TOKSK_KBN1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -855,7 +855,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先区分２"
             T.SqlColNm = "TOKSK_KBN2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -863,7 +863,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先区分３"
             T.SqlColNm = "TOKSK_KBN3"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -871,7 +871,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先区分４"
             T.SqlColNm = "TOKSK_KBN4"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -879,7 +879,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先区分５"
             T.SqlColNm = "TOKSK_KBN5"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -887,7 +887,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "事業所コード"
             T.SqlColNm = "JIGYOU_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -895,7 +895,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "事業所略名"
             T.SqlColNm = "JIGYOU_RM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -903,7 +903,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類コード１"
             T.SqlColNm = "TOKSK_BNR_CD1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -911,7 +911,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類名１"
             T.SqlColNm = "TOKSK_BNR_NM1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -919,7 +919,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類コード２"
             T.SqlColNm = "TOKSK_BNR_CD2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -927,7 +927,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類名２"
             T.SqlColNm = "TOKSK_BNR_NM2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -935,7 +935,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類コード３"
             T.SqlColNm = "TOKSK_BNR_CD3"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -943,7 +943,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類名３"
             T.SqlColNm = "TOKSK_BNR_NM3"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -951,7 +951,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類コード４"
             T.SqlColNm = "TOKSK_BNR_CD4"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -959,7 +959,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類名４"
             T.SqlColNm = "TOKSK_BNR_NM4"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -967,7 +967,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類コード５"
             T.SqlColNm = "TOKSK_BNR_CD5"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -975,7 +975,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先分類名５"
             T.SqlColNm = "TOKSK_BNR_NM5"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -983,7 +983,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "営業担当者コード"
             T.SqlColNm = "EIG_TNT_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -991,7 +991,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "営業担当者略名"
             T.SqlColNm = "EIG_TNT_RM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1000,7 +1000,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "国内/海外区分"
                 T.SqlColNm = "GAIKOKU_FL"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1009,7 +1009,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "得意先種別"
             T.SqlColNm = "TOKSK_SYUBETU"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1017,7 +1017,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "地区コード"
             T.SqlColNm = "TIKU_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1025,7 +1025,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "地区名"
             T.SqlColNm = "TIKU_NM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1034,7 +1034,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "請求先コード"
             T.SqlColNm = "SEQSK_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1042,7 +1042,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "請求先略名"
             T.SqlColNm = "SEQSK_RM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1050,7 +1050,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "入金グループ"
             T.SqlColNm = "NYUKIN_GRP_KBN"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1058,7 +1058,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "与信常備終了日"
             T.SqlColNm = "YSN_T_DAY"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1066,7 +1066,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "与信常備限度額"
             T.SqlColNm = "YSN_T_GAK"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.SyosuKeta = 0
             ' Credit limits use "#,##0": 1234567 shows as 1,234,567 in Excel and is written that
             ' way to text.
@@ -1078,7 +1078,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "与信臨時終了日"
             T.SqlColNm = "YSN_R_DAY"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1086,7 +1086,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "与信臨時限度額"
             T.SqlColNm = "YSN_R_GAK"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.SyosuKeta = 0
             T.FormatStr = "#,##0"
             T.checked = CType(False, Boolean)
@@ -1096,7 +1096,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "締切形式"
             T.SqlColNm = "SIME_TYPE"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1104,7 +1104,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法コード都度請求用"
             T.SqlColNm = "KAISYU_CD_TUDO"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1112,7 +1112,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法名都度請求用"
             T.SqlColNm = "KAISYU_NM_TUDO"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1120,7 +1120,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "締日１"
             T.SqlColNm = "SIME_YMD1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1128,7 +1128,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法コード１"
             T.SqlColNm = "KAISYU_CD1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1136,7 +1136,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法名１"
             T.SqlColNm = "KAISYU_NM1"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1144,7 +1144,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "締日２"
             T.SqlColNm = "SIME_YMD2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1152,7 +1152,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法コード２"
             T.SqlColNm = "KAISYU_CD2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1160,7 +1160,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法名２"
             T.SqlColNm = "KAISYU_NM2"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1168,7 +1168,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "締日３"
             T.SqlColNm = "SIME_YMD3"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1176,7 +1176,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法コード３"
             T.SqlColNm = "KAISYU_CD3"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1185,7 +1185,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "回収方法名３"
             T.SqlColNm = "KAISYU_NM3"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1193,7 +1193,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "中間決算月日"
             T.SqlColNm = "CHUKET_MD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1202,7 +1202,7 @@ Public Class FRM_M32_002
             ' The gap in this heading is a full-width space, not a tab.
             T.JpnColNm = "中間決算　回収方法コード"
             T.SqlColNm = "CHUKET_KAISYU_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1210,7 +1210,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "中間決算　回収方法名"
             T.SqlColNm = "CHUKET_KAISYU_NM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1218,7 +1218,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "本決算月日"
             T.SqlColNm = "HONKET_MD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1226,7 +1226,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "本決算　回収方法コード"
             T.SqlColNm = "HONKET_KAISYU_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1234,7 +1234,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "本決算　回収方法名"
             T.SqlColNm = "HONKET_KAISYU_NM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1242,7 +1242,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "税処理区分"
             T.SqlColNm = "TAX_PROC_FL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1250,7 +1250,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "税端数区分"
             T.SqlColNm = "TAX_HSU_FL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1258,7 +1258,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "金額端数区分"
             T.SqlColNm = "KNG_HSU_FL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1266,7 +1266,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "単価種類"
             T.SqlColNm = "TKA_SYURUI"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1276,7 +1276,7 @@ Public Class FRM_M32_002
             T.SqlColNm = "TKA_KAKE_RATE"
             ' FormatStr is not set here. MakeExcel_Direct applies a number format only when
             ' FormatStr is non-empty, and otherwise writes the value as text in an "@" column.
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1284,7 +1284,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "納品書種類"
             T.SqlColNm = "NHN_PRN_FL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1292,7 +1292,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "請求書種類"
             T.SqlColNm = "SEK_PRN_FL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1301,7 +1301,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "海外文書(受注)"
                 T.SqlColNm = "GAI_JYU_PRN_FL"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1314,7 +1314,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "運送会社コード"
                 T.SqlColNm = "UNSOU_CD"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1322,7 +1322,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "運送会社名"
                 T.SqlColNm = "UNSOU_NM"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1333,7 +1333,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "送付元コード"
                 T.SqlColNm = "SOUFU_CD"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1341,7 +1341,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "送付元略名"
                 T.SqlColNm = "SOUFU_RM"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1350,7 +1350,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "手数料負担区分"
             T.SqlColNm = "TESUURYO_FL"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1358,7 +1358,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "手形サイト"
             T.SqlColNm = "TEGATA_SITE"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1366,7 +1366,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "口座コード"
             T.SqlColNm = "KOZA_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1374,7 +1374,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "口座名"
             T.SqlColNm = "KOZA_NM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1382,7 +1382,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "相殺仕入先コード"
             T.SqlColNm = "SOUSAI_SIRSK_CD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1390,7 +1390,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "相殺仕入先略名"
             T.SqlColNm = "SOUSAI_SIRSK_RM"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1399,7 +1399,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "振込依頼人名"
                 T.SqlColNm = "IRAININ_NM"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1407,7 +1407,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "FB振替依頼"
                 T.SqlColNm = "JIDO_HIKI_YOUHI"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1415,7 +1415,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落口座指定"
                 T.SqlColNm = "JIDO_HIKI_KOZA_FL"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1423,7 +1423,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落銀行コード"
                 T.SqlColNm = "JIDO_BANK_CD"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1431,7 +1431,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落銀行名"
                 T.SqlColNm = "JIDO_BANK_NM"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1439,7 +1439,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落支店コード"
                 T.SqlColNm = "JIDO_SITEN_CD"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1447,7 +1447,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落支店名"
                 T.SqlColNm = "JIDO_SITEN_NM"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1455,7 +1455,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落口座種別"
                 T.SqlColNm = "JIDO_KOZA_SYU"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1463,7 +1463,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落口座番号"
                 T.SqlColNm = "JIDO_KOZA_NO"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1471,7 +1471,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "引落口座名義"
                 T.SqlColNm = "JIDO_MEIGI"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1484,7 +1484,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "通貨コード"
                 T.SqlColNm = "TUKA_CD"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
 
@@ -1492,7 +1492,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "通貨名"
                 T.SqlColNm = "TUKA_NM"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1502,7 +1502,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "弥生補助"
                 T.SqlColNm = "YAYOI_HJO"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1512,7 +1512,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "奉行取引先"
                 T.SqlColNm = "BUGYO_TORISK"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1522,7 +1522,7 @@ Public Class FRM_M32_002
                 T.Initialize()
                 T.JpnColNm = "大蔵大臣補助"
                 T.SqlColNm = "DAIJIN_HJO"
-                T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+                T.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 T.checked = CType(False, Boolean)
                 .Add(T)
             End If
@@ -1534,7 +1534,7 @@ Public Class FRM_M32_002
             T.SqlColNm = "SIYO_KBN"
             ' Usage status is xlGeneral, but both exports convert it in their own Select Case
             ' branch, so it never reaches the generic branches.
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1542,7 +1542,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "登録日時"
             T.SqlColNm = "TRK_YMD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1551,7 +1551,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "更新日時"
             T.SqlColNm = "MNT_YMD"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1559,7 +1559,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "入力担当者コード"
             T.SqlColNm = "INPMAN"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlText
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlText
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1569,7 +1569,7 @@ Public Class FRM_M32_002
             T.SqlColNm = "INPMAN_NM"
             ' As an xlGeneral column, this name goes through the Format branch in MakeTxt. It is
             ' written unenclosed, and a null is written as a formatted zero.
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.checked = CType(False, Boolean)
             .Add(T)
 
@@ -1577,7 +1577,7 @@ Public Class FRM_M32_002
             T.Initialize()
             T.JpnColNm = "更新回数"
             T.SqlColNm = "CNTER"
-            T.XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral
+            T.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             T.checked = CType(False, Boolean)
             .Add(T)
         End With
@@ -1595,7 +1595,7 @@ Public Class FRM_M32_002
     ' [ 戻り値 ]
     '
     '------------------------------------------------------------------------------------------------------------------------
-    Private Function MakeTxt(ByRef PI_OutList As List(Of MasterDefs.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PI_ColTitle As Boolean, _
+    Private Function MakeTxt(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PI_ColTitle As Boolean, _
                               ByRef PI_Kugiri As String, ByRef PI_Kakomi As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim oDtSet As System.Data.DataSet = Nothing                  'データセット
@@ -1695,7 +1695,7 @@ Public Class FRM_M32_002
                                 End If
 
                             Case "得意先種別"
-                                stxt &= MasterDefs.GetValListNm(m_listTokskSyubetu, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listTokskSyubetu, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "締切形式"
                                 ' The codes are compared as literals 0 and 1 here, and the labels
@@ -1713,25 +1713,25 @@ Public Class FRM_M32_002
                                 stxt &= CType(WkDataTbl.Rows.Item(i).Item(WkKey), String)
 
                             Case "税処理区分"
-                                stxt &= MasterDefs.GetValListNm(m_listTaxProcFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listTaxProcFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "税端数区分"
-                                stxt &= MasterDefs.GetValListNm(m_listTaxHsuFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listTaxHsuFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "金額端数区分"
-                                stxt &= MasterDefs.GetValListNm(m_listKngHsuFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listKngHsuFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "単価種類"
-                                stxt &= MasterDefs.GetValListNm(m_listTkaSyurui, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listTkaSyurui, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "納品書種類"
-                                stxt &= MasterDefs.GetValListNm(m_listNhnPrnFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listNhnPrnFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "請求書種類"
-                                stxt &= MasterDefs.GetValListNm(m_listSekPrnFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listSekPrnFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "手数料負担区分"
-                                stxt &= MasterDefs.GetValListNm(m_listTesuuryoFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listTesuuryoFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case "使用区分"
                                 ' A value of 1 gives 使用する here. MakeExcel_Direct looks the value
@@ -1749,12 +1749,12 @@ Public Class FRM_M32_002
                                     stxt &= "しない"
                                 End If
                             Case "引落口座指定"
-                                stxt &= MasterDefs.GetValListNm(m_listJidoHikiKozaFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listJidoHikiKozaFl, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
                             Case "引落口座種別"
-                                stxt &= MasterDefs.GetValListNm(m_listJidoKozaSyu, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
+                                stxt &= MstDef.GetValListNm(m_listJidoKozaSyu, CStr(WkDataTbl.Rows.Item(i).Item(WkKey)))
 
                             Case Else
-                                If PI_OutList(j).XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral Then
+                                If PI_OutList(j).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral Then
                                     If Not WkDataTbl.Rows(i).IsNull(WkKey) Then
                                         ' Example: 1234567 with "#,##0" is written as 1,234,567,
                                         ' with no enclosure.
@@ -1822,7 +1822,7 @@ Public Class FRM_M32_002
     End Function
 
     'エクセルファイルをVBで作成
-    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MasterDefs.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
+    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim oDtSet As System.Data.DataSet = Nothing                  'データセット
         Dim i, j As Integer
@@ -1891,7 +1891,7 @@ Public Class FRM_M32_002
 
                 ' Only xlGeneral columns with a FormatStr get a number format. Every other column
                 ' is set to text ("@") before any value is written.
-                If PI_OutList(j).XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(j).FormatStr <> "" Then
+                If PI_OutList(j).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(j).FormatStr <> "" Then
                     objSheet.Column(j + 1).Style.Numberformat.Format = PI_OutList(j).FormatStr
                 Else
                     '文字列形式にする
@@ -1919,7 +1919,7 @@ Public Class FRM_M32_002
                                 objSheet.Cells(iLineCnt, j + 1).Value = sWork            '対象データセット
 
                             Case "得意先種別"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listTokskSyubetu, CStr(.Item(WkKey)))            '対象データセット
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listTokskSyubetu, CStr(.Item(WkKey)))            '対象データセット
 
                             Case "締切形式"
                                 If CInt(.Item(WkKey)) = 0 Then
@@ -1937,30 +1937,30 @@ Public Class FRM_M32_002
                                 objSheet.Cells(iLineCnt, j + 1).Value = CType(.Item(WkKey), String)            '対象データセット
 
                             Case "税処理区分"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listTaxProcFl, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listTaxProcFl, CStr(.Item(WkKey)))
 
                             Case "税端数区分"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listTaxHsuFl, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listTaxHsuFl, CStr(.Item(WkKey)))
 
                             Case "金額端数区分"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listKngHsuFl, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listKngHsuFl, CStr(.Item(WkKey)))
 
                             Case "単価種類"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listTkaSyurui, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listTkaSyurui, CStr(.Item(WkKey)))
 
                             Case "納品書種類"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listNhnPrnFl, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listNhnPrnFl, CStr(.Item(WkKey)))
 
                             Case "請求書種類"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listSekPrnFl, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listSekPrnFl, CStr(.Item(WkKey)))
 
                             Case "手数料負担区分"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listTesuuryoFl, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listTesuuryoFl, CStr(.Item(WkKey)))
 
                             Case "使用区分"
                                 ' Usage status is looked up in m_listSiyoKbn here, while MakeTxt
                                 ' maps 1 to 使用する.
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listSiyoKbn, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listSiyoKbn, CStr(.Item(WkKey)))
                             Case "FB振替依頼"
                                 If CInt(.Item(WkKey)) = 1 Then
                                     sWork = "する"
@@ -1969,12 +1969,12 @@ Public Class FRM_M32_002
                                 End If
                                 objSheet.Cells(iLineCnt, j + 1).Value = sWork
                             Case "引落口座指定"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listJidoHikiKozaFl, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listJidoHikiKozaFl, CStr(.Item(WkKey)))
                             Case "引落口座種別"
-                                objSheet.Cells(iLineCnt, j + 1).Value = MasterDefs.GetValListNm(m_listJidoKozaSyu, CStr(.Item(WkKey)))
+                                objSheet.Cells(iLineCnt, j + 1).Value = MstDef.GetValListNm(m_listJidoKozaSyu, CStr(.Item(WkKey)))
 
                             Case Else
-                                If PI_OutList(j).XlsDataType = MasterDefs.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
+                                If PI_OutList(j).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(j).FormatStr <> "" Then
                                     If Not .IsNull(WkKey) Then
                                         ' These values must convert to Decimal. A null becomes 0,
                                         ' shown in the column's number format.

@@ -42,19 +42,19 @@ Module MDL_M52_Main
     ' ------------------------------------------------------------------
     '   変数（外部公開）
     ' ------------------------------------------------------------------
-    Public m_listKngHsuFl As New List(Of MasterDefinitions.gtypValList)   ' 管理区分(在庫数管理)リスト
-    Public m_listKakerituYouhi As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listZaikoYouhi As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listTanaHou As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listGenkaHou As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listLotFl As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listJurHissuFl As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listTankaFl As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listGenTankaFl As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listZaiTankaFl As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listKazeiUri As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listKazeiSir As New List(Of MasterDefinitions.gtypValList)   'リスト
-    Public m_listSiyoKbn As New List(Of MasterDefinitions.gtypValList)   'リスト
+    Public m_listKngHsuFl As New List(Of MstDef.gtypValList)   ' 管理区分(在庫数管理)リスト
+    Public m_listKakerituYouhi As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listZaikoYouhi As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listTanaHou As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listGenkaHou As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listLotFl As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listJurHissuFl As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listTankaFl As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listGenTankaFl As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listZaiTankaFl As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listKazeiUri As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listKazeiSir As New List(Of MstDef.gtypValList)   'リスト
+    Public m_listSiyoKbn As New List(Of MstDef.gtypValList)   'リスト
 
     Public _product As ProductData
     Public _taxRate As TaxRateClass                              ' 課税区分マスタ

@@ -206,7 +206,7 @@ Partial Public Class ProductMasterForm
                             ' Initialize clears conditions left by earlier searches. SiyoKbn is
                             ' set to All so a code counts as taken whatever its usage class.
                             _product.m_Joken.Initialize()
-                            _product.m_Joken.SiyoKbn = MasterDefinitions.defFindSiyoKbn.All    '使用区分条件 全て
+                            _product.m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.All    '使用区分条件 全て
 
                             _product.m_Joken.Cd1 = .Cells(i, m_cdCol).Text
                             _product.m_Joken.Cd2 = .Cells(i, m_cdCol).Text

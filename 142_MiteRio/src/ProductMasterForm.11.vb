@@ -32,15 +32,15 @@ Partial Public Class ProductMasterForm
                             ' skipped entirely, because there is nothing to delete.
                             If .Cells(intRow, m_trkCol).Text = "" Then  '登録モード
                                 If CBool(.Cells(intRow, m_delCol).Value) = False Then
-                                    strHin.KousinSiji = MasterDefinitions.defKousin.Add
+                                    strHin.KousinSiji = MstDef.defKousin.Add
                                 End If
                             Else  '登録モード以外
                                 ' Delete is checked before the change flag, so a ticked row is
                                 ' deleted even if it was also edited.
                                 If CBool(.Cells(intRow, m_delCol).Value) Then
-                                    strHin.KousinSiji = MasterDefinitions.defKousin.Del
+                                    strHin.KousinSiji = MstDef.defKousin.Del
                                 ElseIf CInt(.Cells(intRow, m_chgCol).Value) = 1 Then
-                                    strHin.KousinSiji = MasterDefinitions.defKousin.Upd
+                                    strHin.KousinSiji = MstDef.defKousin.Upd
                                 End If
                             End If
 
@@ -53,7 +53,7 @@ Partial Public Class ProductMasterForm
 
                                 ' For a delete only CD is read from the grid. JIGYOU_CD in the
                                 ' delete log entry is therefore not taken from the row.
-                                If strHin.KousinSiji = MasterDefinitions.defKousin.Add Or strHin.KousinSiji = MasterDefinitions.defKousin.Upd Then
+                                If strHin.KousinSiji = MstDef.defKousin.Add Or strHin.KousinSiji = MstDef.defKousin.Upd Then
                                     strHin.NM1 = .Cells(intRow, 4).Text
                                     strHin.NM2 = .Cells(intRow, 5).Text
                                     strHin.KM = .Cells(intRow, 6).Text
@@ -176,9 +176,9 @@ Partial Public Class ProductMasterForm
                                     ' before anything reaches the database. If a later row throws
                                     ' or the transaction is rolled back, these entries remain for
                                     ' changes that were never saved.
-                                    Case MasterDefinitions.defKousin.Del : FK01_WriteOpeLog("登録", "削除" & ", 事業所コード: " & strHin.JIGYOU_CD & ", 商品コード: " & strHin.CD)
-                                    Case MasterDefinitions.defKousin.Upd : FK01_WriteOpeLog("登録", "更新" & ", 事業所コード: " & strHin.JIGYOU_CD & ", 商品コード: " & strHin.CD)
-                                    Case MasterDefinitions.defKousin.Add : FK01_WriteOpeLog("登録", "追加" & ", 事業所コード: " & strHin.JIGYOU_CD & ", 商品コード: " & strHin.CD)
+                                    Case MstDef.defKousin.Del : FK01_WriteOpeLog("登録", "削除" & ", 事業所コード: " & strHin.JIGYOU_CD & ", 商品コード: " & strHin.CD)
+                                    Case MstDef.defKousin.Upd : FK01_WriteOpeLog("登録", "更新" & ", 事業所コード: " & strHin.JIGYOU_CD & ", 商品コード: " & strHin.CD)
+                                    Case MstDef.defKousin.Add : FK01_WriteOpeLog("登録", "追加" & ", 事業所コード: " & strHin.JIGYOU_CD & ", 商品コード: " & strHin.CD)
                                 End Select
 
                                 ary_Write.Add(strHin)
@@ -192,9 +192,9 @@ Partial Public Class ProductMasterForm
                     ' The label text alone decides the mode. Any text other than "新規" is treated
                     ' as an update, and this mode never deletes.
                     If lblMode.Text = "新規" Then
-                        strHin.KousinSiji = MasterDefinitions.defKousin.Add
+                        strHin.KousinSiji = MstDef.defKousin.Add
                     Else
-                        strHin.KousinSiji = MasterDefinitions.defKousin.Upd
+                        strHin.KousinSiji = MstDef.defKousin.Upd
                     End If
 
                     strHin.CD = txtCd.Text
@@ -320,8 +320,8 @@ Partial Public Class ProductMasterForm
                     Select Case strHin.KousinSiji
                         ' As in grid mode, the log entry is written before the database write and
                         ' remains even if that write fails.
-                        Case MasterDefinitions.defKousin.Add : FK01_WriteOpeLog("追加", "商品コード: " & strHin.CD)
-                        Case MasterDefinitions.defKousin.Upd : FK01_WriteOpeLog("修正", "商品コード: " & strHin.CD)
+                        Case MstDef.defKousin.Add : FK01_WriteOpeLog("追加", "商品コード: " & strHin.CD)
+                        Case MstDef.defKousin.Upd : FK01_WriteOpeLog("修正", "商品コード: " & strHin.CD)
                     End Select
                     ary_Write.Add(strHin)
             End Select
@@ -388,18 +388,18 @@ Partial Public Class ProductMasterForm
                 objHin = PI_WriteData.Item(intCnt)
 
                 Select Case objHin.KousinSiji
-                    Case MasterDefinitions.defKousin.Del  '削除
+                    Case MstDef.defKousin.Del  '削除
                         intRtn = _product.FncDelete(objHin.CD, False, PO_ErrMsg)
                         ' Processing stops at the first failing row. The Finally block rolls back
                         ' the earlier rows of this list, so the list is saved completely or not at
                         ' all.
                         If intRtn <> 0 Then Exit Function
 
-                    Case MasterDefinitions.defKousin.Add  '追加
+                    Case MstDef.defKousin.Add  '追加
                         intRtn = _product.FncInsert(objHin, False, PO_ErrMsg)
                         If intRtn <> 0 Then Exit Function
 
-                    Case MasterDefinitions.defKousin.Upd  '更新
+                    Case MstDef.defKousin.Upd  '更新
                         intRtn = _product.FncUpdate(objHin, False, PO_ErrMsg)
                         If intRtn <> 0 Then Exit Function
 

@@ -89,7 +89,7 @@ Partial Public Class ProductMasterForm
             If radLotFl_Lot.Checked Then
                 ' Lot products must hold stock: the value 1 entry ("必要") is selected, and the
                 ' combo is disabled so it cannot be changed back.
-                cboZaikoYouhi.SelectedIndex = MasterDefinitions.GetValListIdx(m_listZaikoYouhi, 1)
+                cboZaikoYouhi.SelectedIndex = MstDef.GetValListIdx(m_listZaikoYouhi, 1)
                 cboZaikoYouhi.Enabled = False
                 ' Unchecking here raises chkSyokeihiFl_CheckedChanged, which clears the account
                 ' code fields and unlocks cboZaikoYouhi, so a lot product cannot keep expense
@@ -237,7 +237,7 @@ Partial Public Class ProductMasterForm
 
     Private Sub MakeSentakuList()
 
-        Dim wList As MasterDefinitions.gtypValList
+        Dim wList As MstDef.gtypValList
         Dim i As Integer
         Dim lstKazeiMst As New List(Of TaxRateClass.gtypKazeiHd)
         Dim strErrInfo As String = ""
@@ -293,7 +293,7 @@ Partial Public Class ProductMasterForm
 
             _taxRate.GetMstLst(lstKazeiMst, False, strErrInfo, True)
 
-            Dim lstTarget As List(Of MasterDefinitions.gtypValList) = m_listTankaFl
+            Dim lstTarget As List(Of MstDef.gtypValList) = m_listTankaFl
             For i = 0 To lstKazeiMst.Count - 1
                 If lstKazeiMst(i).ZEIBUN = 1 Then
                     lstTarget = m_listKazeiUri
@@ -323,7 +323,7 @@ Partial Public Class ProductMasterForm
     ''' Items are added in list order, with the value as the Tag. The Tag tests against 21 and 1
     ''' elsewhere rely on this.
     ''' </summary>
-    Private Sub SetComboItem(ByRef PI_List As List(Of MasterDefinitions.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
+    Private Sub SetComboItem(ByRef PI_List As List(Of MstDef.gtypValList), ByRef PO_Cbo As Ctl_GcColorCombo)
         PO_Cbo.Items.Clear()
 
         For i As Integer = 0 To PI_List.Count - 1
@@ -586,7 +586,7 @@ Partial Public Class ProductMasterForm
             Me.chkKariHjoFl.Enabled = True
             Me.chkKariHjoFl.BackColor = Color.Transparent
 
-            cboZaikoYouhi.SelectedIndex = MasterDefinitions.GetValListIdx(m_listZaikoYouhi, 0)
+            cboZaikoYouhi.SelectedIndex = MstDef.GetValListIdx(m_listZaikoYouhi, 0)
             Me.cboZaikoYouhi.ReadOnly = True
             Me.cboZaikoYouhi.TabStop = False
             txtSoukoCd.Text = ""

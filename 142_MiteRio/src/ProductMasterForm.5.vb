@@ -27,7 +27,7 @@ Partial Public Class ProductMasterForm
                     spdMaster.ActiveSheet.Cells(e.Row, 43).Value = False
                 Else
                     spdMaster.ActiveSheet.Cells(e.Row, 11).Value = CStr(0)
-                    spdMaster.ActiveSheet.Cells(e.Row, 12).Text = MasterDefinitions.GetValListNm(m_listZaikoYouhi, CStr(0))
+                    spdMaster.ActiveSheet.Cells(e.Row, 12).Text = MstDef.GetValListNm(m_listZaikoYouhi, CStr(0))
                 End If
                 If CBool(spdMaster.ActiveSheet.Cells(e.Row, 43).Value) = False Then
                     spdMaster.ActiveSheet.Cells(e.Row, 44).Text = ""
@@ -486,14 +486,14 @@ Partial Public Class ProductMasterForm
                             If CInt(spdMaster_Sheet1.Cells(m_curRow, 15).Value) = 1 Then
                                 Dim strCode As String = CStr(1)
                                 spdMaster_Sheet1.Cells(m_curRow, 11).Text = strCode
-                                spdMaster_Sheet1.Cells(m_curRow, 12).Text = MasterDefinitions.GetValListNm(m_listZaikoYouhi, strCode)
+                                spdMaster_Sheet1.Cells(m_curRow, 12).Text = MstDef.GetValListNm(m_listZaikoYouhi, strCode)
                                 SpdComm.SetCellState(spdMaster_Sheet1, m_curRow, 12, SpdComm.genmCellState.UnEditable_Skip)
                                 strCode = CStr(21)
                                 spdMaster_Sheet1.Cells(m_curRow, 19).Text = strCode
-                                spdMaster_Sheet1.Cells(m_curRow, 20).Text = MasterDefinitions.GetValListNm(m_listGenkaHou, strCode)
+                                spdMaster_Sheet1.Cells(m_curRow, 20).Text = MstDef.GetValListNm(m_listGenkaHou, strCode)
                                 strCode = CStr(21)
                                 spdMaster_Sheet1.Cells(m_curRow, 17).Text = strCode
-                                spdMaster_Sheet1.Cells(m_curRow, 18).Text = MasterDefinitions.GetValListNm(m_listGenkaHou, strCode)
+                                spdMaster_Sheet1.Cells(m_curRow, 18).Text = MstDef.GetValListNm(m_listGenkaHou, strCode)
                                 spdMaster_Sheet1.Cells(m_curRow, 39).Value = False
                                 SpdComm.SetCellState(spdMaster_Sheet1, m_curRow, 39, SpdComm.genmCellState.UnEditable_Skip)
                                 spdMaster.ActiveSheet.Cells(m_curRow, 39).Locked = True
@@ -504,10 +504,10 @@ Partial Public Class ProductMasterForm
                                 ts.Initialize(True)
                                 strCode = CStr(ts.GENKA_HOU)
                                 spdMaster_Sheet1.Cells(m_curRow, 19).Text = strCode
-                                spdMaster_Sheet1.Cells(m_curRow, 20).Text = MasterDefinitions.GetValListNm(m_listGenkaHou, strCode)
+                                spdMaster_Sheet1.Cells(m_curRow, 20).Text = MstDef.GetValListNm(m_listGenkaHou, strCode)
                                 strCode = CStr(ts.TANA_HOU)
                                 spdMaster_Sheet1.Cells(m_curRow, 17).Text = strCode
-                                spdMaster_Sheet1.Cells(m_curRow, 18).Text = MasterDefinitions.GetValListNm(m_listGenkaHou, strCode)
+                                spdMaster_Sheet1.Cells(m_curRow, 18).Text = MstDef.GetValListNm(m_listGenkaHou, strCode)
                                 spdMaster_Sheet1.Cells(m_curRow, 39).Value = False
                                 SpdComm.SetCellState(spdMaster_Sheet1, m_curRow, 39, SpdComm.genmCellState.Editable_NoSkip)
                                 spdMaster.ActiveSheet.Cells(m_curRow, 39).Locked = False

@@ -51,7 +51,7 @@ Partial Public Class ProductMasterForm
     Private Sub SetItiranCboList(ByVal PI_Row As Integer, ByVal PI_Col As Integer)
         Dim strMsg As String = ""
         Dim ii As Integer
-        Dim listVal As List(Of MasterDefinitions.gtypValList) = Nothing
+        Dim listVal As List(Of MstDef.gtypValList) = Nothing
         Try
             ' The target cell is remembered first; key navigation and the lookup handler read
             ' m_curRow and m_curCol.
@@ -485,7 +485,7 @@ Partial Public Class ProductMasterForm
                 ' SiyoKbn starts as All, so leaving both use checkboxes clear means no filter.
                 ' ZaikoYouhi and LotFl have no such default here; with neither box checked they
                 ' keep whatever Initialize set.
-                .SiyoKbn = MasterDefinitions.defFindSiyoKbn.All
+                .SiyoKbn = MstDef.defFindSiyoKbn.All
                 .HinBnrCd1 = Me.txtFindHinBnrCd1.Text
                 .HinBnrCd2 = Me.txtFindHinBnrCd2.Text
                 .HinBnrCd3 = Me.txtFindHinBnrCd3.Text
@@ -517,12 +517,12 @@ Partial Public Class ProductMasterForm
 
 
                 If Me.chkFindSiyoOn.Checked = True And Me.chkFindSiyoOff.Checked = True Then
-                    .SiyoKbn = MasterDefinitions.defFindSiyoKbn.All
+                    .SiyoKbn = MstDef.defFindSiyoKbn.All
                 Else
                     If Me.chkFindSiyoOn.Checked = True Then
-                        .SiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn
+                        .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOn
                     ElseIf Me.chkFindSiyoOff.Checked = True Then
-                        .SiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOff
+                        .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOff
                     End If
                 End If
 

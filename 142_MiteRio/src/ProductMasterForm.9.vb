@@ -102,14 +102,14 @@ Partial Public Class ProductMasterForm
                     ' Each coded field fills two columns: the integer code on the left and its
                     ' name from the value list on the right. Columns 11 to 12, 15 to 16, 17 to 18,
                     ' 19 to 20, 56 to 57, 58 to 59 and 109 to 110 follow this pattern.
-                    sv.Cells(ii, 12).Text = MasterDefinitions.GetValListNm(MDL_M52_Main.m_listZaikoYouhi, m_hinData(ii).ZAIKO_YOUHI)
+                    sv.Cells(ii, 12).Text = MstDef.GetValListNm(MDL_M52_Main.m_listZaikoYouhi, m_hinData(ii).ZAIKO_YOUHI)
                     '倉庫CD
                     sv.Cells(ii, 13).Text = Trim(m_hinData(ii).SOUKO_CD)
                     '倉庫名
                     sv.Cells(ii, 14).Text = Trim(m_hinData(ii).SOUKO_RM)
                     'ロット管理フラグ
                     sv.Cells(ii, 15).Text = CInt(m_hinData(ii).LOT_FL)
-                    sv.Cells(ii, 16).Text = MasterDefinitions.GetValListNm(MDL_M52_Main.m_listLotFl, m_hinData(ii).LOT_FL)
+                    sv.Cells(ii, 16).Text = MstDef.GetValListNm(MDL_M52_Main.m_listLotFl, m_hinData(ii).LOT_FL)
                     '商品分類1CD
                     sv.Cells(ii, 27).Text = Trim(m_hinData(ii).HIN_BNR_CD1)
                     '商品分類1名
@@ -180,16 +180,16 @@ Partial Public Class ProductMasterForm
                     sv.Cells(ii, 66).Value = m_hinData(ii).HIRI_SUR
                     '計算方法フラグ
                     sv.Cells(ii, 56).Text = CInt(m_hinData(ii).KNG_HSU_FL)
-                    sv.Cells(ii, 57).Text = MasterDefinitions.GetValListNm(MDL_M52_Main.m_listKngHsuFl, m_hinData(ii).KNG_HSU_FL)
+                    sv.Cells(ii, 57).Text = MstDef.GetValListNm(MDL_M52_Main.m_listKngHsuFl, m_hinData(ii).KNG_HSU_FL)
                     '掛率計上区分
                     sv.Cells(ii, 58).Text = CInt(m_hinData(ii).KAKERITU_YOUHI)
-                    sv.Cells(ii, 59).Text = MasterDefinitions.GetValListNm(MDL_M52_Main.m_listKakerituYouhi, m_hinData(ii).KAKERITU_YOUHI)
+                    sv.Cells(ii, 59).Text = MstDef.GetValListNm(MDL_M52_Main.m_listKakerituYouhi, m_hinData(ii).KAKERITU_YOUHI)
                     '棚卸方向
                     sv.Cells(ii, 17).Text = CInt(m_hinData(ii).TANA_HOU)
-                    sv.Cells(ii, 18).Text = MasterDefinitions.GetValListNm(MDL_M52_Main.m_listTanaHou, m_hinData(ii).TANA_HOU)
+                    sv.Cells(ii, 18).Text = MstDef.GetValListNm(MDL_M52_Main.m_listTanaHou, m_hinData(ii).TANA_HOU)
                     '原価方法
                     sv.Cells(ii, 19).Text = CInt(m_hinData(ii).GENKA_HOU)
-                    sv.Cells(ii, 20).Text = MasterDefinitions.GetValListNm(MDL_M52_Main.m_listGenkaHou, m_hinData(ii).GENKA_HOU)
+                    sv.Cells(ii, 20).Text = MstDef.GetValListNm(MDL_M52_Main.m_listGenkaHou, m_hinData(ii).GENKA_HOU)
                     '単価フラグ
                     sv.Cells(ii, 21).Text = m_hinData(ii).TANKA_FL
                     ' Any TANKA_FL other than P or C, including empty, is shown as the
@@ -317,7 +317,7 @@ Partial Public Class ProductMasterForm
 
                     '使用区分
                     sv.Cells(ii, 109).Text = CInt(m_hinData(ii).SIYO_KBN)
-                    sv.Cells(ii, 110).Text = MasterDefinitions.GetValListNm(MDL_M52_Main.m_listSiyoKbn, m_hinData(ii).SIYO_KBN)
+                    sv.Cells(ii, 110).Text = MstDef.GetValListNm(MDL_M52_Main.m_listSiyoKbn, m_hinData(ii).SIYO_KBN)
                     '構成フラグ
                     Select Case m_hinData(ii).KOUSEI_FL
                         ' A KOUSEI_FL that is neither KanseiHin nor SetHin is shown as unrelated.

@@ -437,7 +437,7 @@ Public Class ProductPrintSettingsForm
             .m_Joken.Initialize()
             .m_Joken.Cd1 = txtCd1.Text
             .m_Joken.Cd2 = txtCd2.Text
-            If ExcludeUnusedCheck.Checked = True Then .m_Joken.SiyoKbn = MasterDefinitions.defFindSiyoKbn.SiyoOn
+            If ExcludeUnusedCheck.Checked = True Then .m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.SiyoOn
         End With
     End Sub
     Private Sub XlsxReport1_Error(sender As Object, e As ReportErrorEventArgs)
@@ -501,9 +501,9 @@ Public Class ProductPrintSettingsForm
             ' Both buttons share this handler and are told apart by Control.Name. Renaming
             ' btnExcel in the designer would turn the Excel button into a text export.
             If CType(sender, Control).Name = "btnExcel" Then
-                fExcelForm = New FRM_FK09_001(MasterDefinitions.defMstOutListType.Excel, "商品")
+                fExcelForm = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "商品")
             Else
-                fExcelForm = New FRM_FK09_001(MasterDefinitions.defMstOutListType.Text, "商品")
+                fExcelForm = New FRM_FK09_001(MstDef.defMstOutListType.Text, "商品")
             End If
 
             '出力項目、ファイル名の選択
@@ -562,10 +562,10 @@ Public Class ProductPrintSettingsForm
     ''' of the DataSet from GetHin. JpnColNm is both the output title and the key MakeTxt and
     ''' MakeExcel_Direct use to pick code-to-name conversions.
     ''' </summary>
-    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MasterDefinitions.gtypMstListKoumoku))
-        Dim gt As MasterDefinitions.gtypMstListKoumoku
+    Private Sub CreateKoumokuList(ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
+        Dim gt As MstDef.gtypMstListKoumoku
 
-        gt = New MasterDefinitions.gtypMstListKoumoku
+        gt = New MstDef.gtypMstListKoumoku
         With PO_KoumokuList
             .Clear()
 
@@ -574,28 +574,28 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "商品コード"
             gt.SqlColNm = "HIN_CD"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
 
             gt.Initialize()
             gt.JpnColNm = "品名"
             gt.SqlColNm = "HIN_NM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
 
             gt.Initialize()
             gt.JpnColNm = "カナ"
             gt.SqlColNm = "HIN_KM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
 
             gt.Initialize()
             gt.JpnColNm = "商品略名"
             gt.SqlColNm = "HIN_RM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
 
@@ -604,128 +604,128 @@ Public Class ProductPrintSettingsForm
             ' it.
             gt.JpnColNm = "規格・型番(" & gstrKIKAKU_TITLE & ")"
             gt.SqlColNm = "HIN_NM2"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
 
             gt.Initialize()
             gt.JpnColNm = "単位"
             gt.SqlColNm = "TANI_NM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "事業所コード"
             gt.SqlColNm = "JIGYOU_CD"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "事業所略名"
             gt.SqlColNm = "JIGYOU_RM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "倉庫コード"
             gt.SqlColNm = "SOUKO_CD"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "倉庫略名"
             gt.SqlColNm = "SOUKO_RM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "ロット区分"
             gt.SqlColNm = "LOT_FL"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "課税区分売上"
             gt.SqlColNm = "KAZEI_URIRM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "課税区分仕入"
             gt.SqlColNm = "KAZEI_SIRRM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類コード１"
             gt.SqlColNm = "HIN_BNR_CD1"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類名１"
             gt.SqlColNm = "HIN_BNR_NM1"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類コード２"
             gt.SqlColNm = "HIN_BNR_CD2"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類名２"
             gt.SqlColNm = "HIN_BNR_NM2"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類コード３"
             gt.SqlColNm = "HIN_BNR_CD3"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類名３"
             gt.SqlColNm = "HIN_BNR_NM3"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類コード４"
             gt.SqlColNm = "HIN_BNR_CD4"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類名４"
             gt.SqlColNm = "HIN_BNR_NM4"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類コード５"
             gt.SqlColNm = "HIN_BNR_CD5"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類名５"
             gt.SqlColNm = "HIN_BNR_NM5"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類コード６"
             gt.SqlColNm = "HIN_BNR_CD6"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品分類名６"
             gt.SqlColNm = "HIN_BNR_NM6"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
 
@@ -737,7 +737,7 @@ Public Class ProductPrintSettingsForm
                 gt.SqlColNm = "SYOKEIHI_FL"
                 ' xlGeneral without a FormatStr: the text export runs it through Format with an
                 ' empty pattern, and the Excel export writes it as text.
-                gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                 gt.checked = False
                 .Add(gt)
                 Select Case gunyKAIKEI_SOFT
@@ -745,57 +745,57 @@ Public Class ProductPrintSettingsForm
                         gt.Initialize()
                         gt.JpnColNm = "借方科目"
                         gt.SqlColNm = "BUGYO_KARI_KMK"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
                         gt.Initialize()
                         gt.JpnColNm = "借方補助使用"
                         gt.SqlColNm = "BUGYO_KARI_HJO_FL"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                         gt.checked = False
                         .Add(gt)
                         gt.Initialize()
                         gt.JpnColNm = "借方補助"
                         gt.SqlColNm = "BUGYO_KARI_HJO"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
                     Case FKDef.genmKaikeiSoft.Yayoi
                         gt.Initialize()
                         gt.JpnColNm = "借方科目"
                         gt.SqlColNm = "YAYOI_KARI_KMK"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
                         gt.Initialize()
                         gt.JpnColNm = "借方補助使用"
                         gt.SqlColNm = "YAYOI_KARI_HJO_FL"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                         gt.checked = False
                         .Add(gt)
                         gt.Initialize()
                         gt.JpnColNm = "借方補助"
                         gt.SqlColNm = "YAYOI_KARI_HJO"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
                     Case FKDef.genmKaikeiSoft.Daijin
                         gt.Initialize()
                         gt.JpnColNm = "借方科目"
                         gt.SqlColNm = "DAIJIN_KARI_KMK"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
                         gt.Initialize()
                         gt.JpnColNm = "借方補助使用"
                         gt.SqlColNm = "DAIJIN_KARI_HJO_FL"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
                         gt.checked = False
                         .Add(gt)
                         gt.Initialize()
                         gt.JpnColNm = "借方補助"
                         gt.SqlColNm = "DAIJIN_KARI_HJO"
-                        gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+                        gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
                         gt.checked = False
                         .Add(gt)
                 End Select
@@ -805,37 +805,37 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "商品区分１"
             gt.SqlColNm = "HIN_KBN1"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品区分２"
             gt.SqlColNm = "HIN_KBN2"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品区分３"
             gt.SqlColNm = "HIN_KBN3"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品区分４"
             gt.SqlColNm = "HIN_KBN4"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "商品区分５"
             gt.SqlColNm = "HIN_KBN5"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "単位重量"
             gt.SqlColNm = "TANI_JUR"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             ' Numeric columns carry both decimal digits and display pattern. The Excel export
             ' formats the column with FormatStr and writes Decimal values; the text export runs
             ' the value through Format.
@@ -846,13 +846,13 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "重量単位"
             gt.SqlColNm = "JUR_TANI_NM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "標準入数"
             gt.SqlColNm = "HIRI_SUR"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = 0
             gt.FormatStr = "#,##0"
             gt.checked = False
@@ -860,61 +860,61 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "ケース単位"
             gt.SqlColNm = "CASE_TANI_NM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "金額端数区分"
             gt.SqlColNm = "KNG_HSU_FL"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "掛率使用要否"
             gt.SqlColNm = "KAKERITU_YOUHI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "在庫管理要否"
             gt.SqlColNm = "ZAIKO_YOUHI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "棚卸評価法"
             gt.SqlColNm = "TANA_HOU"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "売上原価計算法"
             gt.SqlColNm = "GENKA_HOU"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "単価区分"
             gt.SqlColNm = "TANKA_FL"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "原単価区分"
             gt.SqlColNm = "G_TANKA_FL"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "在庫単価区分"
             gt.SqlColNm = "ZAI_TANKA_FL"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "標準原価単価税抜"
             gt.SqlColNm = "HGEN_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -922,7 +922,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準原価重量単価税抜"
             gt.SqlColNm = "HGEN_JUR_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -930,7 +930,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準売上単価税抜"
             gt.SqlColNm = "HURI_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -938,7 +938,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準売上単価税込"
             gt.SqlColNm = "HURI_TNK_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -946,7 +946,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準売上ｹｰｽ単価税抜"
             gt.SqlColNm = "HURI_CASE_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -954,7 +954,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準売上ｹｰｽ単価税込"
             gt.SqlColNm = "HURI_CASE_TNK_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -962,7 +962,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準売上重量単価税抜"
             gt.SqlColNm = "HURI_JUR_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -970,7 +970,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準売上重量単価税込"
             gt.SqlColNm = "HURI_JUR_TNK_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -978,7 +978,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価１税抜"
             gt.SqlColNm = "URI_TNK1_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -986,7 +986,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価１税込"
             gt.SqlColNm = "URI_TNK1_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -994,7 +994,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価１税抜"
             gt.SqlColNm = "URI_CASE_TNK1_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1002,7 +1002,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価１税込"
             gt.SqlColNm = "URI_CASE_TNK1_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1010,7 +1010,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価１税抜"
             gt.SqlColNm = "URI_JUR_TNK1_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1018,7 +1018,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価１税込"
             gt.SqlColNm = "URI_JUR_TNK1_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1026,7 +1026,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価２税抜"
             gt.SqlColNm = "URI_TNK2_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1034,7 +1034,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価２税込"
             gt.SqlColNm = "URI_TNK2_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1042,7 +1042,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価２税抜"
             gt.SqlColNm = "URI_CASE_TNK2_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1050,7 +1050,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価２税込"
             gt.SqlColNm = "URI_CASE_TNK2_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1058,7 +1058,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価２税抜"
             gt.SqlColNm = "URI_JUR_TNK2_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1066,7 +1066,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価２税込"
             gt.SqlColNm = "URI_JUR_TNK2_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1074,7 +1074,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価３税抜"
             gt.SqlColNm = "URI_TNK3_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1082,7 +1082,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価３税込"
             gt.SqlColNm = "URI_TNK3_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1090,7 +1090,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価３税抜"
             gt.SqlColNm = "URI_CASE_TNK3_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1098,7 +1098,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価３税込"
             gt.SqlColNm = "URI_CASE_TNK3_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1106,7 +1106,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価３税抜"
             gt.SqlColNm = "URI_JUR_TNK3_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1114,7 +1114,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価３税込"
             gt.SqlColNm = "URI_JUR_TNK3_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1122,7 +1122,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価４税抜"
             gt.SqlColNm = "URI_TNK4_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1130,7 +1130,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上単価４税込"
             gt.SqlColNm = "URI_TNK4_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1138,7 +1138,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価４税抜"
             gt.SqlColNm = "URI_CASE_TNK4_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1146,7 +1146,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上ケース単価４税込"
             gt.SqlColNm = "URI_CASE_TNK4_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1154,7 +1154,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価４税抜"
             gt.SqlColNm = "URI_JUR_TNK4_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1162,7 +1162,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "売上重量単価４税込"
             gt.SqlColNm = "URI_JUR_TNK4_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1170,7 +1170,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "在庫単価税抜"
             gt.SqlColNm = "ZAIKO_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1178,7 +1178,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "在庫重量単価税抜"
             gt.SqlColNm = "ZAIKO_JUR_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1186,7 +1186,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準仕入単価税抜"
             gt.SqlColNm = "HSIR_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1194,7 +1194,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準仕入単価税込"
             gt.SqlColNm = "HSIR_TNK_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1202,7 +1202,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準仕入重量単価税抜"
             gt.SqlColNm = "HSIR_JUR_TNK_NUKI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1210,7 +1210,7 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "標準仕入重量単価税込"
             gt.SqlColNm = "HSIR_JUR_TNK_KOMI"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.SyosuKeta = gKetaTANKA_SYOSU_DISP
             gt.FormatStr = gstrFmtTankaSyosuDisp
             gt.checked = False
@@ -1218,43 +1218,43 @@ Public Class ProductPrintSettingsForm
             gt.Initialize()
             gt.JpnColNm = "得意先コード"
             gt.SqlColNm = "TOKSK_CD"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "得意先略名"
             gt.SqlColNm = "TOKSK_RM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "仕入先コード"
             gt.SqlColNm = "SIRSK_CD"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "仕入先略名"
             gt.SqlColNm = "SIRSK_RM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "備考"
             gt.SqlColNm = "BIKOU"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "備考2"
             gt.SqlColNm = "BIKOU2"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "備考3"
             gt.SqlColNm = "BIKOU3"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
@@ -1262,43 +1262,43 @@ Public Class ProductPrintSettingsForm
             ' xlGeneral, but both exports convert this column by its title, so the general branch
             ' never sees it.
             gt.SqlColNm = "SIYO_KBN"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "完成品/ｾｯﾄ品"
             gt.SqlColNm = "KOUSEI_FL"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "登録日時"
             gt.SqlColNm = "TRK_YMD"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "更新日時"
             gt.SqlColNm = "MNT_YMD"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "入力担当者コード"
             gt.SqlColNm = "INPMAN"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlText
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlText
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "入力担当者略名"
             gt.SqlColNm = "INPMAN_RM"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.checked = False
             .Add(gt)
             gt.Initialize()
             gt.JpnColNm = "更新回数"
             gt.SqlColNm = "CNTER"
-            gt.XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral
+            gt.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             gt.checked = False
             .Add(gt)
         End With
@@ -1307,7 +1307,7 @@ Public Class ProductPrintSettingsForm
     ''' Writes the selected columns to PI_FileNm, one product per line. Returns 0 on success and
     ''' -255 on failure, cancel or empty result, with the reason in PO_ErrMsg.
     ''' </summary>
-    Private Function MakeTxt(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), _
+    Private Function MakeTxt(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), _
                              ByRef PI_FileNm As String, _
                              ByRef PI_ColTitle As Boolean, _
                              ByRef PI_Kugiri As String, _
@@ -1455,7 +1455,7 @@ Public Class ProductPrintSettingsForm
                                 ' as 0 in the column's pattern, e.g. "#,##0" gives "0". Entries
                                 ' without a FormatStr, such as 登録日時 or 更新回数, go through Format
                                 ' with an empty pattern, so a null there also prints "0".
-                                If PI_OutList(colNO).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral Then
+                                If PI_OutList(colNO).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral Then
                                     If tbl.Rows(rowNO).IsNull(wkStr) = False Then
                                         txtLine = txtLine & Format(tbl.Rows(rowNO)(wkStr), PI_OutList(colNO).FormatStr)
                                     Else
@@ -1516,7 +1516,7 @@ Public Class ProductPrintSettingsForm
     ''' starts at row 2, one column per selected item. Returns 0 after saving and opening the file,
     ''' -255 otherwise with PO_ErrMsg set.
     ''' </summary>
-    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MasterDefinitions.gtypMstListKoumoku), _
+    Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), _
                                          ByRef PI_FileNm As String, _
                                          ByRef PO_ErrMsg As String) _
                                         As Integer
@@ -1586,7 +1586,7 @@ Public Class ProductPrintSettingsForm
                 ' 諸経費区分 or 登録日時. The data loop applies the same test and writes strings to those
                 ' columns. Keep both conditions identical or numbers land in text-formatted
                 ' columns.
-                If PI_OutList(colNO).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(colNO).FormatStr <> "" Then
+                If PI_OutList(colNO).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral AndAlso PI_OutList(colNO).FormatStr <> "" Then
                     ExcelApp.Column(colNO + 1).Style.Numberformat.Format = PI_OutList(colNO).FormatStr
                 Else
                     ExcelApp.Column(colNO + 1).Style.Numberformat.Format = "@"
@@ -1650,7 +1650,7 @@ Public Class ProductPrintSettingsForm
                                 ' 使用しない, this uses the m_listSiyoKbn lookup.
                                 ExcelApp.Cells(recIdx, colNO + 1).Value = GetValListNm(m_listSiyoKbn, CStr(.Item(wkStr)))
                             Case Else
-                                If PI_OutList(colNO).XlsDataType = MasterDefinitions.defMstListExcelFormat.xlGeneral And PI_OutList(colNO).FormatStr <> "" Then
+                                If PI_OutList(colNO).XlsDataType = MstDef.defMstListExcelFormat.xlGeneral And PI_OutList(colNO).FormatStr <> "" Then
                                     If .IsNull(wkStr) = False Then
                                         ' A null becomes 0 rather than an empty cell. A value that
                                         ' cannot be converted to Decimal throws and ends the

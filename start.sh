@@ -1,0 +1,29 @@
+#!/bin/bash
+# Starts the program here: the database side (the SQL Server stand-in, stubs/sqlserver) when it
+# is down, then the main menu bin/FkHanbai.exe, or with a PG ID the one program
+# bin/FkHb_<PG_ID>.exe, under Mono. Both get the start arguments "KaiCd InpMan Tanmatu TanmatuName"
+# (the menu reads the terminal from them; its company and user come from the login).
+# Usage: bash start.sh [PG_ID]        e.g. bash start.sh        bash start.sh M50
+set -e
+cd "$(dirname "$0")"
+
+if [ -f stubs/sqlserver/start.sh ]; then
+    bash stubs/sqlserver/start.sh
+fi
+
+if [ -n "$1" ]; then
+    EXE=bin/FkHb_$1.exe
+else
+    EXE=bin/FkHanbai.exe
+fi
+if [ ! -f "$EXE" ]; then
+    echo "$EXE is not built (dotnet build MiteRio.sln)" >&2
+    exit 1
+fi
+
+export MONO_IOMAP=all
+if [ -n "$DISPLAY" ]; then
+    exec mono "$EXE" 0001 9999 T001 TERM1
+else
+    exec xvfb-run -a mono "$EXE" 0001 9999 T001 TERM1
+fi
