@@ -3,7 +3,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 
 Partial Public Class PurchaseHistoryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "コントロールのスタイル設定用定数"
     '----------------------------------------------------------------------

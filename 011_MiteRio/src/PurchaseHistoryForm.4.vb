@@ -8,7 +8,7 @@ Imports AppGlobals
 #End Region
 
 Partial Public Class PurchaseHistoryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "定数定義"
 #End Region

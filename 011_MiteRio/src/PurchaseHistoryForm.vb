@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread.CellType
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class PurchaseHistoryForm
 
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer

@@ -11,7 +11,7 @@ Imports VBReport
 
 
 Partial Public Class BudgetRegistrationForm
-    Inherits MiteRio.ReportFormBase
+    Inherits FRM_COM01_001
 
 #Region "変数"
 

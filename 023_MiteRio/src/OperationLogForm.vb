@@ -68,6 +68,12 @@ Public Class OperationLogForm
             Me.Text = lblFrmTitle.Text
             spdBody.Visible = False
 
+            ' The full height has to be read while the designer layout is still expanded. After
+            ' DispJoken1(False) below it would read 20.
+            m_Height_Joken1 = Me.grpJoken1.Height
+            ' m_IsDispJoken1 starts False, so this call collapses the detail conditions on open
+            ' and replaces the designer's button text with "表示".
+            Call DispJoken1(m_IsDispJoken1)
             '前回終了時のウィンドウ状態・位置を復元する
             pnl1.Dock = DockStyle.Fill
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWinState) = 0 And strWinState <> "" Then
@@ -92,12 +98,6 @@ Public Class OperationLogForm
                 End If
             End If
 
-            ' The full height has to be read while the designer layout is still expanded. After
-            ' DispJoken1(False) below it would read 20.
-            m_Height_Joken1 = Me.grpJoken1.Height
-            ' m_IsDispJoken1 starts False, so this call collapses the detail conditions on open
-            ' and replaces the designer's button text with "表示".
-            Call DispJoken1(m_IsDispJoken1)
             'インプットマン以外はログ期間の設定を出来なくする
             If Not gstrInpMan = "9999" Then
                 btnLogTerm.Visible = False

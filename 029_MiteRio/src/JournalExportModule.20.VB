@@ -8,7 +8,7 @@ Partial Module JournalExportModule
 #End Region
 
 #Region "弥生会計仕訳ワークを読込む"
-    Private Function ReadWkData_Sha_2_DayGrp(ByRef PI_frmSyori As ProcessingForm, ByVal PI_IsAkaTenki As Boolean, _
+    Private Function ReadWkData_Sha_2_DayGrp(ByRef PI_frmSyori As FRM_COM09_001, ByVal PI_IsAkaTenki As Boolean, _
                                              ByRef PO_ErrMsg As String, _
                                              Optional ByVal PI_MiharaiKariKmk As String = "", Optional ByVal PI_MiharaiKasiKmk As String = "", _
                                              Optional ByVal PI_MiharaiFusen1 As Integer = 0, Optional ByVal PI_MiharaiFusen2 As Integer = 0) As Integer
@@ -34,7 +34,7 @@ Partial Module JournalExportModule
 
             SQL = SQL & "SELECT "
             SQL = SQL & " SW.DEN_YMD, "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 SQL = SQL & " SW.M28_YAYOI_BMN, "
             Else
                 SQL = SQL & " SPACE(24) AS M28_YAYOI_BMN, "
@@ -79,7 +79,7 @@ Partial Module JournalExportModule
             SQL = SQL & " WF21_SIWAKE_SHA AS SW "
             SQL = SQL & " INNER JOIN C81_YAYOI AS YSM ON "
             SQL = SQL & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
-            SQL = SQL & "   YSM.KAISYA_CD = '" & Replace(FkMain.gstrKaiCd, "'", "''") & "' AND "
+            SQL = SQL & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
             SQL = SQL & "   YSM.TENKI_KBN = " & 2 & ") "
             SQL = SQL & "WHERE "
             If PI_IsAkaTenki = True Then
@@ -89,7 +89,7 @@ Partial Module JournalExportModule
             End If
             SQL = SQL & "GROUP BY "
             SQL = SQL & " SW.DEN_YMD, "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 SQL = SQL & " SW.M28_YAYOI_BMN, "
             End If
             SQL = SQL & " SW.DENKU_CD, "
@@ -120,15 +120,15 @@ Partial Module JournalExportModule
             SQL = SQL & "WHERE "
             SQL = SQL & " NOT (WK.KIN = 0 AND WK.ZEIOFF = 0 AND WK.ZEI = 0) "
             SQL = SQL & "ORDER BY "
-            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 SQL = SQL & " WK.DEN_YMD, WK.M28_YAYOI_BMN, WK.KARI_KMK, WK.DENKU_CD "
             Else
                 SQL = SQL & " WK.DEN_YMD, WK.KARI_KMK, WK.DENKU_CD "
             End If
 
             reader = New DataSet
-            Select Case FkMain.gcnnMain.ExecuteAdapter(SQL, reader, "")
-                Case DatabaseDefinitions.Com01Err.Suc
+            Select Case FK01.gcnnMain.ExecuteAdapter(SQL, reader, "")
+                Case Com01Def.Com01Err.Ok
 
                     With strPreGrpKey
                         .DEN_YMD = "*---Dummy---*"                     '0243 CHG
@@ -145,7 +145,7 @@ Partial Module JournalExportModule
 
                             If iSiwakeCnt_GrpMei > 0 Then
                                 '支払管理の場合
-                                If dblMiharai <> 0 AndAlso FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then '0263 ADD
+                                If dblMiharai <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then '0263 ADD
                                     iSiwakeCnt_Rec += 1
                                     ReDim Preserve g_ShaSiwake(iSiwakeCnt_Rec)
                                     iSiwakeCnt_GrpMei += 1
@@ -213,7 +213,7 @@ Partial Module JournalExportModule
                                 .KARI_HJO = ""
                             End If
 
-                            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                                 If CInt(drRow.Item("C81_KARI_BMN_FL")) = 1 Then
                                     .KARI_BMN = Trim(strPreGrpKey.BUKA_YAYOI_BMN)
                                 Else
@@ -224,7 +224,7 @@ Partial Module JournalExportModule
                                 .KARI_BMN = ""
                             End If
                             Dim iZeirit As Integer = 0
-                            iZeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "Q2", strPreGrpKey.DEN_YMD)
+                            iZeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "Q2", strPreGrpKey.DEN_YMD)
                             .KARI_ZEIKBN = CStr(drRow.Item("C81_KARI_ZEIKBN")).Trim() & iZeirit & "%"         '0263 CHG
                             If .KARI_ZEIKBN = iZeirit & "%" Then '0263
                                 .KARI_ZEIKBN = "対象外"
@@ -238,7 +238,7 @@ Partial Module JournalExportModule
                                 .KASI_HJO = ""
                             End If
 
-                            If FkMain.gunySIWAKE_BMN = FkDefs.genmSiwakeBmn.Ari Then
+                            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                                 If CInt(drRow.Item("C81_KASI_BMN_FL")) = 1 Then
                                     .KASI_BMN = Trim(strPreGrpKey.BUKA_YAYOI_BMN)      '部門を指定
                                 Else
@@ -248,7 +248,7 @@ Partial Module JournalExportModule
                                 .KASI_BMN = ""
                             End If
 
-                            iZeirit = TaxRateModule.FK14_GetZeirit(m_KazeiAll, "Q2", strPreGrpKey.DEN_YMD)
+                            iZeirit = MDL_FK14.FK14_GetZeirit(m_KazeiAll, "Q2", strPreGrpKey.DEN_YMD)
                             .KASI_ZEIKBN = CStr(drRow.Item("C81_KASI_ZEIKBN")).Trim() & iZeirit & "%"      '0263 CHG
                             If .KASI_ZEIKBN = iZeirit & "%" Then   '0263
                                 .KASI_ZEIKBN = "対象外"
@@ -258,7 +258,7 @@ Partial Module JournalExportModule
                             .TEKIYOU = CStr(drRow.Item("C81_TEKIYOU")).Trim()       '0263 ADD
 
                             If .TEKIYOU = "" Then       '0263 ADD
-                                .TEKIYOU = DateConversion.ToYMDFormat(strPreGrpKey.DEN_YMD, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD) & " " &
+                                .TEKIYOU = Com06.ToYMDFormat(strPreGrpKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " &
                                            CStr(drRow.Item("DENKU_RM")).Trim()
                             End If          '0263 ADD
 
@@ -292,7 +292,7 @@ Partial Module JournalExportModule
 
                     If iSiwakeCnt_GrpMei > 0 Then
                         '支払管理の場合
-                        If dblMiharai <> 0 AndAlso FkMain.gunyMIHARAI_OPTION = FkDefs.genmMiharaiOption.Ari Then '0263 ADD
+                        If dblMiharai <> 0 AndAlso FK01.gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then '0263 ADD
                             iSiwakeCnt_Rec += 1
                             ReDim Preserve g_ShaSiwake(iSiwakeCnt_Rec)
                             iSiwakeCnt_GrpMei += 1
@@ -313,7 +313,7 @@ Partial Module JournalExportModule
 
                     ret = 0                         '0291 ADD
 
-                Case DatabaseDefinitions.Com01Err.Inv
+                Case Com01Def.Com01Err.Inv
 
                     ret = 15
 
@@ -375,7 +375,7 @@ Partial Module JournalExportModule
         P_ShaSiwake.KASI_ZEIKBN = "対象外"
         P_ShaSiwake.KASI_GAK = PI_MihaKin                               '0263
         P_ShaSiwake.KASI_ZEI = 0                                        '0263
-        P_ShaSiwake.TEKIYOU = DateConversion.ToYMDFormat(PI_GrpKey.DEN_YMD, DateConversion.FORMAT_DATE_TYPE.SLASH_YMD)
+        P_ShaSiwake.TEKIYOU = Com06.ToYMDFormat(PI_GrpKey.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
         P_ShaSiwake.BANGOU = ""                         '0268 ADD
         P_ShaSiwake.KIJITU = ""                         '0268 ADD
         P_ShaSiwake.TORI_TYPE = 0 '0268 ADD

@@ -11,7 +11,7 @@ Imports GrapeCity
 Imports System.Drawing
 
 Partial Public Class LotSlipEntryForm
-    Inherits MiteRio.FormCommonBase
+    Inherits FRM_COM01_001
 
 #Region " 定数"
     ''' <summary>

@@ -1,6 +1,6 @@
 Imports GrapeCity.Win.Editors
 Partial Class PublicationSettingsForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents pnlItiranBd As Panel
     Friend WithEvents ImeComp As GcIme

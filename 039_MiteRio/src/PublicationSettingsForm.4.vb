@@ -1,5 +1,5 @@
 Partial Public Class PublicationSettingsForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     Private Sub bgWorkerHyoji_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkerHyoji.RunWorkerCompleted
         Dim strMsg As String = ""

@@ -267,7 +267,7 @@ Module MDL_M50_001
             sql.AppendLine(" M53.HIN_CD = M52.HIN_CD AND ")
             sql.AppendLine(" M53.KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ")
             sql.AppendLine("WHERE ")
-            sql.AppendLine(" M52.ZAIKO_YOUHI = " & MasterDefinitions.defZaikoYouhi.Youhi & " AND ")
+            sql.AppendLine(" M52.ZAIKO_YOUHI = " & MstDef.defZaikoYouhi.Youhi & " AND ")
             sql.AppendLine(" M50.SOUKO_CD = '" & SqlEsc(PI_SoukoCd) & "' AND ")
             ' An empty bound leaves that side open, and both bounds are inclusive. For example,
             ' From "A100" To "A199" includes both codes.
@@ -353,7 +353,7 @@ Module MDL_M50_001
 
             ds = New DataSet
             '在庫管理要否が「要」の商品を読み込む
-            If gcnnMain.ExecuteAdapter("SELECT HIN_CD FROM M52_HIN WHERE ZAIKO_YOUHI = " & MasterDefinitions.defZaikoYouhi.Youhi & " AND KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ",
+            If gcnnMain.ExecuteAdapter("SELECT HIN_CD FROM M52_HIN WHERE ZAIKO_YOUHI = " & MstDef.defZaikoYouhi.Youhi & " AND KAISYA_CD = '" & SqlEsc(gstrKaiCd) & "' ",
                                         ds, "") <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "在庫管理が必要な商品コードの取得に失敗しました"
                 Exit Try
@@ -393,20 +393,20 @@ Module MDL_M50_001
                     End If
 
                     '在庫数の範囲が超えてないか見る
-                    If .SAITEI_ZAI < -MasterDefinitions.C_Max7digitNum Or .SAITEI_ZAI > MasterDefinitions.C_Max7digitNum Then
-                        PO_ErrMsg = "最低在庫量が" & -MasterDefinitions.C_Max7digitNum & "～" & MasterDefinitions.C_Max7digitNum &
+                    If .SAITEI_ZAI < -MstDef.C_Max7digitNum Or .SAITEI_ZAI > MstDef.C_Max7digitNum Then
+                        PO_ErrMsg = "最低在庫量が" & -MstDef.C_Max7digitNum & "～" & MstDef.C_Max7digitNum &
                         " の範囲外です。((倉庫コード = " & .SOUKO_CD & ")"
                         Exit Try
                     End If
 
-                    If .TEKISEI_ZAI < -MasterDefinitions.C_Max7digitNum Or .TEKISEI_ZAI > MasterDefinitions.C_Max7digitNum Then
-                        PO_ErrMsg = "適正在庫量が" & -MasterDefinitions.C_Max7digitNum & "～" & MasterDefinitions.C_Max7digitNum &
+                    If .TEKISEI_ZAI < -MstDef.C_Max7digitNum Or .TEKISEI_ZAI > MstDef.C_Max7digitNum Then
+                        PO_ErrMsg = "適正在庫量が" & -MstDef.C_Max7digitNum & "～" & MstDef.C_Max7digitNum &
                         " の範囲外です。((倉庫コード = " & .SOUKO_CD & ")"
                         Exit Try
                     End If
 
-                    If .SAIDAI_ZAI < -MasterDefinitions.C_Max7digitNum Or .SAIDAI_ZAI > MasterDefinitions.C_Max7digitNum Then
-                        PO_ErrMsg = "最大在庫量が" & -MasterDefinitions.C_Max7digitNum & "～" & MasterDefinitions.C_Max7digitNum &
+                    If .SAIDAI_ZAI < -MstDef.C_Max7digitNum Or .SAIDAI_ZAI > MstDef.C_Max7digitNum Then
+                        PO_ErrMsg = "最大在庫量が" & -MstDef.C_Max7digitNum & "～" & MstDef.C_Max7digitNum &
                         " の範囲外です。((倉庫コード = " & .SOUKO_CD & ")"
                         Exit Try
                     End If

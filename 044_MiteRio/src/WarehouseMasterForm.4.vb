@@ -479,7 +479,7 @@ Partial Public Class WarehouseMasterForm
 
                 'DBから倉庫一覧を取得
                 If CType(cboItiranJigyou.SelectedItem.Tag, String).Trim <> "" Then
-                    .JigyouCd = CType(cboItiranJigyou.SelectedItem.Tag, String)
+                    .BusinessCode = CType(cboItiranJigyou.SelectedItem.Tag, String)
                 End If
 
                 '画面項目値をセット
@@ -568,30 +568,30 @@ Partial Public Class WarehouseMasterForm
 
                     'データ設定
                     For i As Integer = 0 To m_soukoData.Count - 1
-                        .Cells(i, 2).Text = Trim(m_soukoData(i).CD)
-                        .Cells(i, 3).Text = Trim(m_soukoData(i).NM)
-                        .Cells(i, 4).Text = Trim(m_soukoData(i).RM)
-                        .Cells(i, 5).Text = Trim(m_soukoData(i).KM)
+                        .Cells(i, 2).Text = Trim(m_soukoData(i).Code)
+                        .Cells(i, 3).Text = Trim(m_soukoData(i).Name)
+                        .Cells(i, 4).Text = Trim(m_soukoData(i).Remarks)
+                        .Cells(i, 5).Text = Trim(m_soukoData(i).KanaName)
                         .Cells(i, 6).Text = Trim(m_soukoData(i).POST_NO)
-                        .Cells(i, 7).Text = Trim(m_soukoData(i).ADR1)
-                        .Cells(i, 8).Text = Trim(m_soukoData(i).ADR2)
+                        .Cells(i, 7).Text = Trim(m_soukoData(i).Address1)
+                        .Cells(i, 8).Text = Trim(m_soukoData(i).Address2)
                         .Cells(i, 9).Text = Trim(m_soukoData(i).TELNO)
-                        .Cells(i, 10).Text = Trim(m_soukoData(i).FAXNO)
+                        .Cells(i, 10).Text = Trim(m_soukoData(i).Fax)
                         .Cells(i, 11).Text = Trim(m_soukoData(i).MAIL)
                         .Cells(i, 12).Text = Trim(m_soukoData(i).SOUKO_BNR_CD)
                         .Cells(i, 13).Text = Trim(m_soukoData(i).SOUKO_BNR_NM)
-                        .Cells(i, 14).Text = Trim(m_soukoData(i).JIGYOU_CD)
-                        .Cells(i, 15).Text = Trim(m_soukoData(i).JIGYOU_RM)
-                        .Cells(i, 16).Text = Trim(m_soukoData(i).EIG_TNT_CD)
-                        .Cells(i, 17).Text = Trim(m_soukoData(i).EIG_TNT_RM)
+                        .Cells(i, 14).Text = Trim(m_soukoData(i).BusinessCode)
+                        .Cells(i, 15).Text = Trim(m_soukoData(i).BusinessRemarks)
+                        .Cells(i, 16).Text = Trim(m_soukoData(i).SalesStaffCode)
+                        .Cells(i, 17).Text = Trim(m_soukoData(i).SalesStaffRemarks)
                         .Cells(i, 18).Text = m_soukoData(i).SOUKO_KBN
                         ' Column 18 keeps the raw class value and column 19 its name from
                         ' m_listSoukoKbn; columns 20 and 21 pair the same way for use class.
                         .Cells(i, 19).Text = MstDef.GetValListNm(m_listSoukoKbn, m_soukoData(i).SOUKO_KBN)
-                        .Cells(i, 20).Text = m_soukoData(i).SIYO_KBN
-                        .Cells(i, 21).Text = MstDef.GetValListNm(m_listSiyoKbn, m_soukoData(i).SIYO_KBN)
-                        .Cells(i, 22).Text = m_soukoData(i).TRK_YMD
-                        .Cells(i, 23).Text = m_soukoData(i).MNT_YMD
+                        .Cells(i, 20).Text = m_soukoData(i).InUseFlag
+                        .Cells(i, 21).Text = MstDef.GetValListNm(m_listSiyoKbn, m_soukoData(i).InUseFlag)
+                        .Cells(i, 22).Text = m_soukoData(i).RegisteredDate
+                        .Cells(i, 23).Text = m_soukoData(i).ModifiedDate
                         .Cells(i, 24).Text = m_soukoData(i).INPMAN
                         ' Set through Value rather than Text so the integer style on column 25
                         ' receives a number.

@@ -189,9 +189,9 @@ Partial Public Class WarehouseMasterForm
                                 m_clsSouko.m_Joken.Initialize()
                                 ' SiyoKbn All makes the lookup include codes marked as not in
                                 ' use. Such a code still blocks a new row with the same code.
-                                m_clsSouko.m_Joken.SiyoKbn = defFindSiyoKbn.All
-                                m_clsSouko.m_Joken.Cd1 = .Cells(wRowIdx, m_cdCol).Text
-                                m_clsSouko.m_Joken.Cd2 = .Cells(wRowIdx, m_cdCol).Text
+                                m_clsSouko.m_Joken.InUse = defFindSiyoKbn.All
+                                m_clsSouko.m_Joken.FromCode = .Cells(wRowIdx, m_cdCol).Text
+                                m_clsSouko.m_Joken.ToCode = .Cells(wRowIdx, m_cdCol).Text
 
                                 ' 新規追加でDBに存在しないか
                                 '  →存在した場合エラー
@@ -331,9 +331,9 @@ Partial Public Class WarehouseMasterForm
                 '---------------------------
                 ' 重複チェック
                 m_clsSouko.m_Joken.Initialize()
-                m_clsSouko.m_Joken.SiyoKbn = defFindSiyoKbn.All
-                m_clsSouko.m_Joken.Cd1 = txtCd.Text
-                m_clsSouko.m_Joken.Cd2 = txtCd.Text
+                m_clsSouko.m_Joken.InUse = defFindSiyoKbn.All
+                m_clsSouko.m_Joken.FromCode = txtCd.Text
+                m_clsSouko.m_Joken.ToCode = txtCd.Text
 
                 ' 新規追加の際に、既にレコードがあるならエラー
                 wRet = m_clsSouko.GetSouko(wSoukoAry, wMsg)
@@ -442,34 +442,34 @@ Partial Public Class WarehouseMasterForm
                             ' or it is new and marked for deletion.
                             If wSyousai.KousinSiji <> 0 Then
                                 ' 倉庫コード
-                                wSyousai.CD = .Cells(wRowIdx, 2).Text
+                                wSyousai.Code = .Cells(wRowIdx, 2).Text
 
                                 ' For deletes only the code is filled, so the delete log below
                                 ' reads the business code straight from column 14.
                                 If wSyousai.KousinSiji = defKousin.Add Or wSyousai.KousinSiji = defKousin.Upd Then
                                     ' 倉庫名
-                                    wSyousai.NM = .Cells(wRowIdx, 3).Text
+                                    wSyousai.Name = .Cells(wRowIdx, 3).Text
 
                                     ' 倉庫略称名
-                                    wSyousai.RM = .Cells(wRowIdx, 4).Text
+                                    wSyousai.Remarks = .Cells(wRowIdx, 4).Text
 
                                     ' 倉庫希望名
-                                    wSyousai.KM = .Cells(wRowIdx, 5).Text
+                                    wSyousai.KanaName = .Cells(wRowIdx, 5).Text
 
                                     ' 郵便番号
                                     wSyousai.POST_NO = .Cells(wRowIdx, 6).Text
 
                                     ' 住所1
-                                    wSyousai.ADR1 = .Cells(wRowIdx, 7).Text
+                                    wSyousai.Address1 = .Cells(wRowIdx, 7).Text
 
                                     ' 住所2
-                                    wSyousai.ADR2 = .Cells(wRowIdx, 8).Text
+                                    wSyousai.Address2 = .Cells(wRowIdx, 8).Text
 
                                     ' 電話番号
                                     wSyousai.TELNO = .Cells(wRowIdx, 9).Text
 
                                     ' FAX番号
-                                    wSyousai.FAXNO = .Cells(wRowIdx, 10).Text
+                                    wSyousai.Fax = .Cells(wRowIdx, 10).Text
 
                                     ' MAIL
                                     wSyousai.MAIL = .Cells(wRowIdx, 11).Text
@@ -478,16 +478,16 @@ Partial Public Class WarehouseMasterForm
                                     wSyousai.SOUKO_BNR_CD = .Cells(wRowIdx, 12).Text
 
                                     ' 事業コード
-                                    wSyousai.JIGYOU_CD = .Cells(wRowIdx, 14).Text
+                                    wSyousai.BusinessCode = .Cells(wRowIdx, 14).Text
 
                                     ' 営業担当コード
-                                    wSyousai.EIG_TNT_CD = .Cells(wRowIdx, 16).Text
+                                    wSyousai.SalesStaffCode = .Cells(wRowIdx, 16).Text
 
                                     ' 倉庫区分
                                     wSyousai.SOUKO_KBN = CInt(.Cells(wRowIdx, 18).Value)
 
                                     ' 使用区分
-                                    wSyousai.SIYO_KBN = CInt(.Cells(wRowIdx, 20).Value)
+                                    wSyousai.InUseFlag = CInt(.Cells(wRowIdx, 20).Value)
 
                                     ' 入力者
                                     wSyousai.INPMAN = gstrInpMan
@@ -500,11 +500,11 @@ Partial Public Class WarehouseMasterForm
 
                                 Select Case wSyousai.KousinSiji
                                     Case defKousin.Del
-                                        FK01_WriteOpeLog("登録", "削除, 事業所コード: " & .Cells(wRowIdx, 14).Text & ", 倉庫コード: " & wSyousai.CD)
+                                        FK01_WriteOpeLog("登録", "削除, 事業所コード: " & .Cells(wRowIdx, 14).Text & ", 倉庫コード: " & wSyousai.Code)
                                     Case defKousin.Upd
-                                        FK01_WriteOpeLog("登録", "更新, 事業所コード: " & wSyousai.JIGYOU_CD & ", 倉庫コード: " & wSyousai.CD)
+                                        FK01_WriteOpeLog("登録", "更新, 事業所コード: " & wSyousai.BusinessCode & ", 倉庫コード: " & wSyousai.Code)
                                     Case defKousin.Add
-                                        FK01_WriteOpeLog("登録", "追加, 事業所コード: " & wSyousai.JIGYOU_CD & ", 倉庫コード: " & wSyousai.CD)
+                                        FK01_WriteOpeLog("登録", "追加, 事業所コード: " & wSyousai.BusinessCode & ", 倉庫コード: " & wSyousai.Code)
                                 End Select
 
                                 '追加・修正・削除リストにコピー
@@ -529,31 +529,31 @@ Partial Public Class WarehouseMasterForm
                         wSyousai.KousinSiji = defKousin.Upd
                     End If
                     ' 倉庫コード
-                    wSyousai.CD = txtCd.Text
+                    wSyousai.Code = txtCd.Text
 
                     ' 倉庫名
-                    wSyousai.NM = Trim(txtNm1.Text)
+                    wSyousai.Name = Trim(txtNm1.Text)
 
                     ' 倉庫略称名
-                    wSyousai.RM = Trim(txtRm.Text)
+                    wSyousai.Remarks = Trim(txtRm.Text)
 
                     ' 倉庫希望名
-                    wSyousai.KM = Trim(KanaNameInput.Text)
+                    wSyousai.KanaName = Trim(KanaNameInput.Text)
 
                     ' 郵便番号
                     wSyousai.POST_NO = Trim(txtPostNo.Text)
 
                     ' 住所1
-                    wSyousai.ADR1 = Trim(txtAdr1.Text)
+                    wSyousai.Address1 = Trim(txtAdr1.Text)
 
                     ' 住所2
-                    wSyousai.ADR2 = Trim(txtAdr2.Text)
+                    wSyousai.Address2 = Trim(txtAdr2.Text)
 
                     ' 電話番号
                     wSyousai.TELNO = Trim(txtTelno.Text)
 
                     ' FAX番号
-                    wSyousai.FAXNO = Trim(txtFaxno.Text)
+                    wSyousai.Fax = Trim(txtFaxno.Text)
 
                     ' MAIL
                     wSyousai.MAIL = Trim(txtMail.Text)
@@ -562,19 +562,19 @@ Partial Public Class WarehouseMasterForm
                     wSyousai.SOUKO_BNR_CD = txtSoukoBnrCd.Text
 
                     ' 事業コード
-                    wSyousai.JIGYOU_CD = BusinessCombo.SelectedItem.Tag
+                    wSyousai.BusinessCode = BusinessCombo.SelectedItem.Tag
 
                     ' 営業担当コード
-                    wSyousai.EIG_TNT_CD = txtEigTntCd.Text
+                    wSyousai.SalesStaffCode = txtEigTntCd.Text
 
                     ' 倉庫区分
                     wSyousai.SOUKO_KBN = CInt(cboSoukoKbn.SelectedItem.Tag)
 
                     ' 使用区分
                     If ActiveRadio.Checked = True Then
-                        wSyousai.SIYO_KBN = genmSiyoKbn.SiyoOn
+                        wSyousai.InUseFlag = genmSiyoKbn.SiyoOn
                     Else
-                        wSyousai.SIYO_KBN = genmSiyoKbn.SiyoOff
+                        wSyousai.InUseFlag = genmSiyoKbn.SiyoOff
                     End If
 
                     ' 入力者
@@ -585,9 +585,9 @@ Partial Public Class WarehouseMasterForm
 
                     Select Case wSyousai.KousinSiji
                         Case defKousin.Upd
-                            FK01_WriteOpeLog("修正", "倉庫コード: " & wSyousai.CD)
+                            FK01_WriteOpeLog("修正", "倉庫コード: " & wSyousai.Code)
                         Case defKousin.Add
-                            FK01_WriteOpeLog("追加", "倉庫コード: " & wSyousai.CD)
+                            FK01_WriteOpeLog("追加", "倉庫コード: " & wSyousai.Code)
                     End Select
 
                     '追加・修正・削除リストにコピー
@@ -661,7 +661,7 @@ Partial Public Class WarehouseMasterForm
             If PI_WriteData Is Nothing Then wRtn = 0 : Exit Try
             If PI_WriteData.Count = 0 Then wRtn = 0 : Exit Try
 
-            wRet = m_clsSouko.m_Com01.BeginTrans()
+            wRet = m_clsSouko.Connector.BeginTrans()
             If wRet <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
@@ -679,7 +679,7 @@ Partial Public Class WarehouseMasterForm
                 Select Case wWriteData.KousinSiji
 
                     Case defKousin.Del
-                        wRet = m_clsSouko.FncDelete(wWriteData.CD, False, PO_ErrMsg)
+                        wRet = m_clsSouko.FncDelete(wWriteData.Code, False, PO_ErrMsg)
                         If wRet <> 0 Then
                             Exit Try
                         End If
@@ -702,7 +702,7 @@ Partial Public Class WarehouseMasterForm
             Next
 
             ' コミット
-            m_clsSouko.m_Com01.Commit()
+            m_clsSouko.Connector.Commit()
             ' bTran is cleared only after Commit returns. If Commit throws, the Catch and
             ' Finally blocks still see bTran True and roll back.
             bTran = False
@@ -725,7 +725,7 @@ Partial Public Class WarehouseMasterForm
             ' exception.
             If wRtn <> 0 And bTran Then
                 ' ロールバック
-                m_clsSouko.m_Com01.RollBack()
+                m_clsSouko.Connector.RollBack()
                 bTran = False
             End If
 
@@ -850,9 +850,9 @@ Partial Public Class WarehouseMasterForm
 
             ' 重複チェック
             m_clsSouko.m_Joken.Initialize()
-            m_clsSouko.m_Joken.Cd1 = txtCd.Text
-            m_clsSouko.m_Joken.Cd2 = txtCd.Text
-            m_clsSouko.m_Joken.SiyoKbn = defFindSiyoKbn.All
+            m_clsSouko.m_Joken.FromCode = txtCd.Text
+            m_clsSouko.m_Joken.ToCode = txtCd.Text
+            m_clsSouko.m_Joken.InUse = defFindSiyoKbn.All
 
             wRet = m_clsSouko.GetSouko(wSoukoAry, wMsg)
             If wRet < 0 Then Exit Sub
@@ -914,21 +914,21 @@ Partial Public Class WarehouseMasterForm
 
                 'コントロールに値設定
                 ' 表示名
-                txtNm1.Text = wSoukoAry.Item(0).NM
+                txtNm1.Text = wSoukoAry.Item(0).Name
                 ' 略称名
-                txtRm.Text = wSoukoAry.Item(0).RM
+                txtRm.Text = wSoukoAry.Item(0).Remarks
                 ' 希望名
-                KanaNameInput.Text = wSoukoAry.Item(0).KM
+                KanaNameInput.Text = wSoukoAry.Item(0).KanaName
                 ' 郵便番号
                 txtPostNo.Text = wSoukoAry.Item(0).POST_NO
                 ' 住所1
-                txtAdr1.Text = wSoukoAry.Item(0).ADR1
+                txtAdr1.Text = wSoukoAry.Item(0).Address1
                 ' 住所2
-                txtAdr2.Text = wSoukoAry.Item(0).ADR2
+                txtAdr2.Text = wSoukoAry.Item(0).Address2
                 ' 電話番号
                 txtTelno.Text = wSoukoAry.Item(0).TELNO
                 ' FAX番号
-                txtFaxno.Text = wSoukoAry.Item(0).FAXNO
+                txtFaxno.Text = wSoukoAry.Item(0).Fax
                 ' MAIL
                 txtMail.Text = wSoukoAry.Item(0).MAIL
 
@@ -937,21 +937,21 @@ Partial Public Class WarehouseMasterForm
                 txtSoukoBnrCd.CdCheck()
 
                 '事業所
-                FK04_GetComboSelectIndex(BusinessCombo, wSoukoAry.Item(0).JIGYOU_CD, True, -1, 0)
+                FK04_GetComboSelectIndex(BusinessCombo, wSoukoAry.Item(0).BusinessCode, True, -1, 0)
                 '営業担当
-                txtEigTntCd.Text = wSoukoAry.Item(0).EIG_TNT_CD
+                txtEigTntCd.Text = wSoukoAry.Item(0).SalesStaffCode
                 txtEigTntCd.CdCheck()
 
                 ' 倉庫区分
                 cboSoukoKbn.SelectedIndex = GetValListIdx(m_listSoukoKbn, wSoukoAry.Item(0).SOUKO_KBN)
                 '使用区分
-                If wSoukoAry.Item(0).SIYO_KBN = genmSiyoKbn.SiyoOn Then
+                If wSoukoAry.Item(0).InUseFlag = genmSiyoKbn.SiyoOn Then
                     ActiveRadio.Checked = True
                 Else
                     radSiyoOff.Checked = True
                 End If
 
-                lblMntYmd.Text = wSoukoAry.Item(0).MNT_YMD
+                lblMntYmd.Text = wSoukoAry.Item(0).ModifiedDate
                 lblInpman.Text = wSoukoAry.Item(0).INPMAN
                 lblCnter.Text = wSoukoAry.Item(0).CNTER & "回"
 

@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports MstDef.defMstListExcelFormat
+Imports MiteRio.MstDef.defMstListExcelFormat
 
 Partial Public Class WarehouseMasterForm
   Inherits FRM_COM01_001
@@ -50,7 +50,7 @@ Partial Public Class WarehouseMasterForm
                                                                                        txtMail.ModifiedChanged,
                                                                                        txtAdr1.ModifiedChanged, txtPostNo.ModifiedChanged, txtNm1.ModifiedChanged,
                                                                                        txtRm.ModifiedChanged, txtSoukoBnrCd.ModifiedChanged, txtEigTntCd.ModifiedChanged,
-                                                                                       cboSoukoKbn.ModifiedChanged, cboJigyou.ModifiedChanged, KanaNameInput.ModifiedChanged
+                                                                                       cboSoukoKbn.ModifiedChanged, BusinessCombo.ModifiedChanged, KanaNameInput.ModifiedChanged
     ' The mode flips to KobetuEditChanged only in 修正 mode. In any other mode, edits leave the mode
     ' unchanged.
     If lblMode.Text = "修正" Then 'コードは 登録モード時にしか変えられない
@@ -70,7 +70,7 @@ Partial Public Class WarehouseMasterForm
   End Sub
 
   Private Sub radSiyoOn_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-                                                                               Handles radSiyoOn.CheckedChanged
+                                                                               Handles ActiveRadio.CheckedChanged
     If lblMode.Text = "修正" Then 'コードは 登録モード時にしか変えられない
       ' No Modified check is made here, so any change to the radio while in 修正 mode marks the
       ' record edited.

@@ -136,7 +136,7 @@ Module BackupBatch
         Try
             PO_ErrMsg = ""
 
-            If FK01_GetUnyoInfoOne(gstrPgID, "", "BackupDir", lc_working, PO_ErrMsg, "", "", "") <> 0 Then
+            If FK01_GetUnyoInfoOne(gstrPgID, "", "BackupDir", lc_working, PO_ErrMsg, "", "", "") < 0 Then
                 PO_ErrMsg = "作成先フォルダの設定の取得に失敗しました" & vbNewLine & PO_ErrMsg
                 Exit Try
             End If
@@ -242,7 +242,7 @@ Module BackupBatch
             WriteLog("コピーを開始します")
 
             Dim lc_working As String = ""
-            If FK01_GetUnyoInfoOne(gstrPgID, "", "CopyDir", lc_working, lc_ErrMsg, "", "", "") <> 0 Then
+            If FK01_GetUnyoInfoOne(gstrPgID, "", "CopyDir", lc_working, lc_ErrMsg, "", "", "") < 0 Then
 
                 lc_ErrMsg = "コピー先フォルダの設定の取得に失敗しました" & vbNewLine & lc_ErrMsg
                 Exit Try

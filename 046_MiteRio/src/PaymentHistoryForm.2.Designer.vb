@@ -1,5 +1,5 @@
 Partial Class PaymentHistoryForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev
     Friend WithEvents grpKey As System.Windows.Forms.GroupBox

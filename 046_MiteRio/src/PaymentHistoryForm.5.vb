@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Public Class PaymentHistoryForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     '自分(スプレッドのシート)が参照する集約所情報
 

@@ -1,5 +1,5 @@
 Partial Public Class CollectionMethodForm
-    Inherits MiteRio.BaseMasterForm
+    Inherits FRM_COM01_001
 
     ''' <summary>
     ''' このフォームの状態を示す列挙体

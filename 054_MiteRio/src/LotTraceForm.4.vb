@@ -1,7 +1,7 @@
 Imports AdvanceSoftware.VBReport
 
 Partial Public Class LotTraceForm
-    Inherits MiteRio.CommonBaseForm
+    Inherits FRM_COM01_001
 
 #Region "定数宣言"
     ' 帳票用定数

@@ -5,7 +5,7 @@ Imports GrapeCity.Win.Editors
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class SalesPerformanceForm
-    Inherits MiteRio.ReportBaseForm
+    Inherits FRM_COM01_001
 
     'Windows フォーム デザイナーで必要です。
     Private components As System.ComponentModel.IContainer

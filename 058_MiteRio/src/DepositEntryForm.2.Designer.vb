@@ -1,5 +1,5 @@
 Partial Class DepositEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents Ani_ProgressRev1 As Ani_ProgressRev
     Friend WithEvents grpKey As System.Windows.Forms.GroupBox

@@ -1,5 +1,5 @@
 Partial Class DepositEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtEditorNum As Ctl_GcColorNum
     Friend WithEvents txtEditorStr_Nm As Ctl_GcColorText

@@ -4,7 +4,7 @@ Option Explicit On
 Imports GrapeCity.Win.Editors
 
 Partial Public Class DepositEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     '---------------------------------------------------------------------------------------
     ' DepositEntryForm(入力部) : クラス変数宣言部

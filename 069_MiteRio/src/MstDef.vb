@@ -692,6 +692,14 @@ Public Module MstDef
         xlText = 2
     End Enum
 
+    '在庫管理の要否(M52_HIN.ZAIKO_YOUHI)
+    Public Enum defZaikoYouhi
+        Youhi = 1
+    End Enum
+
+    '7桁の数量の上限
+    Public Const C_Max7digitNum As Integer = 9999999
+
     Public Enum defMstOutListType
         Excel
         Text

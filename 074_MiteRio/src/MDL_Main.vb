@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 
+Imports System.Data.SqlClient
 Imports System.Text
 Imports System.Threading
 
@@ -141,7 +142,7 @@ Module MDL_Main
             sql.AppendLine(" IsNull(M30.KYOKA_KBN, 0) AS KYOKA_KBN, ")
             sql.AppendLine(" CASE WHEN EXISTS (SELECT * FROM M30_KENGEN AS M30T ")
             sql.AppendLine("                   WHERE M30T.KAISYA_CD = C12.KAISYA_CD AND ")
-            sql.AppendLine("                         M30T.TAN_CD = '" & Com06_ForSql(Trim(gstrInpMan)) & "') ")
+            sql.AppendLine("                         M30T.TAN_CD = @TAN_CD) ")
             sql.AppendLine("      THEN IsNull(M30L.KYOKA_KBN, 0) ELSE -1 END AS KYOKA_KBN_Login ")
             sql.AppendLine("FROM C12_PROGRAM AS C12 ")
             sql.AppendLine("LEFT JOIN M30_KENGEN AS M30 ON ")
@@ -151,14 +152,16 @@ Module MDL_Main
             sql.AppendLine("LEFT JOIN M30_KENGEN AS M30L ON ")
             sql.AppendLine(" M30L.KAISYA_CD = C12.KAISYA_CD AND ")
             sql.AppendLine(" M30L.PG_ID = C12.PG_ID AND ")
-            sql.AppendLine(" M30L.TAN_CD = '" & Com06_ForSql(Trim(gstrInpMan)) & "' ")
+            sql.AppendLine(" M30L.TAN_CD = @TAN_CD ")
             sql.AppendLine("WHERE ")
             sql.AppendLine(" C12.SIYO_KBN = 1 AND ")
-            sql.AppendLine(" C12.KAISYA_CD = '" & Com06_ForSql(gstrKaiCd) & "' ")
+            sql.AppendLine(" C12.KAISYA_CD = @KAISYA_CD ")
             sql.AppendLine("ORDER BY C12.PG_ID")
 
             ds = New DataSet()
-            ret = gcnnMain.ExecuteAdapter(sql.ToString, ds, "C12_PROGRAM")
+            ret = gcnnMain.ExecuteAdapter(sql.ToString, ds, "C12_PROGRAM",
+                                          New SqlParameter("@TAN_CD", Trim(gstrInpMan)),
+                                          New SqlParameter("@KAISYA_CD", gstrKaiCd))
             If ret < Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "プログラムマスタの読み込みに失敗しました。"
                 Exit Try
@@ -211,12 +214,15 @@ Module MDL_Main
             strSQL = strSQL & "SELECT HWND FROM C14_ACTIVE_PG "
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " HWND <> 0 AND "
-            strSQL = strSQL & " PG_ID = '" & Com06_ForSql(PI_PgId) & "' AND "
-            strSQL = strSQL & " TANID = '" & Com06_ForSql(gstrTanmatu) & "' AND "
-            strSQL = strSQL & " KAISYA_CD = '" & Com06_ForSql(gstrKaiCd) & "' "
+            strSQL = strSQL & " PG_ID = @PG_ID AND "
+            strSQL = strSQL & " TANID = @TANID AND "
+            strSQL = strSQL & " KAISYA_CD = @KAISYA_CD "
 
             ds = New DataSet()
-            ret = gcnnMain.ExecuteAdapter(strSQL, ds, "")
+            ret = gcnnMain.ExecuteAdapter(strSQL, ds, "",
+                                          New SqlParameter("@PG_ID", PI_PgId),
+                                          New SqlParameter("@TANID", gstrTanmatu),
+                                          New SqlParameter("@KAISYA_CD", gstrKaiCd))
             If ret = Com01Def.Com01Err.Inv Then
                 intRtn = Com01Def.Com01Err.Inv
                 Exit Try

@@ -1627,17 +1627,17 @@ Public Class FRM_LU11_001
 
                 ' CInt on an empty or non-numeric value throws, and ReadIni catches and reports
                 ' it. Any number other than the four listed falls back to None.
-                Select Case CType(CInt(wstrIniVal), ReceivablesReport.enmFk26Jogai)
-                    Case ReceivablesReport.enmFk26Jogai.Uri_Nyk_Seq_Zero
-                        MDL_LU11_Main.m_Joken.Jogai = ReceivablesReport.enmFk26Jogai.Uri_Nyk_Seq_Zero
-                    Case ReceivablesReport.enmFk26Jogai.Uri_Seq_Zero
-                        MDL_LU11_Main.m_Joken.Jogai = ReceivablesReport.enmFk26Jogai.Uri_Seq_Zero
-                    Case ReceivablesReport.enmFk26Jogai.Uri_Zero
-                        MDL_LU11_Main.m_Joken.Jogai = ReceivablesReport.enmFk26Jogai.Uri_Zero
-                    Case ReceivablesReport.enmFk26Jogai.Seq_Zero
-                        MDL_LU11_Main.m_Joken.Jogai = ReceivablesReport.enmFk26Jogai.Seq_Zero
+                Select Case CType(CInt(wstrIniVal), FK26.enmFk26Jogai)
+                    Case FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero
+                        MDL_LU11_Main.m_Joken.Jogai = FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero
+                    Case FK26.enmFk26Jogai.Uri_Seq_Zero
+                        MDL_LU11_Main.m_Joken.Jogai = FK26.enmFk26Jogai.Uri_Seq_Zero
+                    Case FK26.enmFk26Jogai.Uri_Zero
+                        MDL_LU11_Main.m_Joken.Jogai = FK26.enmFk26Jogai.Uri_Zero
+                    Case FK26.enmFk26Jogai.Seq_Zero
+                        MDL_LU11_Main.m_Joken.Jogai = FK26.enmFk26Jogai.Seq_Zero
                     Case Else
-                        MDL_LU11_Main.m_Joken.Jogai = ReceivablesReport.enmFk26Jogai.None
+                        MDL_LU11_Main.m_Joken.Jogai = FK26.enmFk26Jogai.None
                 End Select
 
             End If

@@ -141,7 +141,7 @@ Public Class FRM_LU11_002
         ErrCheck = -255
         Try
             PO_ErrMsg = ""
-            ErrCheck = C_ERROR_NONE
+            ErrCheck = C_OK
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -188,7 +188,7 @@ Public Class FRM_LU11_002
                 End If
             End If
 
-            InitPrinter = C_ERROR_NONE
+            InitPrinter = C_OK
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
@@ -232,7 +232,7 @@ Public Class FRM_LU11_002
                 End Select
 
             End With
-            InitControl = C_ERROR_NONE
+            InitControl = C_OK
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
@@ -272,7 +272,7 @@ Public Class FRM_LU11_002
                 End Select
 
             End With
-            SetJoken = C_ERROR_NONE
+            SetJoken = C_OK
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _

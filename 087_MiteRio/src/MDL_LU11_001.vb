@@ -48,7 +48,7 @@ Module MDL_LU11_001
         Public TokskKbn5 As String
         Public JigyouCd As String
         Public FuyoFukumu As Boolean
-        Public Jogai As ReceivablesReport.enmFk26Jogai
+        Public Jogai As FK26.enmFk26Jogai
 
         'クリア処理
         Public Sub Initialize()
@@ -76,7 +76,7 @@ Module MDL_LU11_001
                 JigyouCd = ""
             End If
             FuyoFukumu = False
-            Jogai = ReceivablesReport.enmFk26Jogai.None
+            Jogai = FK26.enmFk26Jogai.None
         End Sub
 
     End Structure

@@ -1,4 +1,4 @@
-Module ReceivablesReport
+Module FK26
 
     Private m_ds As New DataSet
     Private m_wkTblNm As String
@@ -42,7 +42,7 @@ Module ReceivablesReport
             m_ds.Tables.Clear()
 
             ' ワーク・テーブル名設定
-            Select Case gusrFK26_Joken.ProgramId
+            Select Case gusrFK26_Joken.PgId
                 Case "LU11"
                     m_wkTblNm = "WLU11_SEIQ_ITIRAN"
                 Case "LU14"
@@ -155,7 +155,7 @@ Module ReceivablesReport
                 End With
 
                 ' 計算項目追加
-                If gusrFK26_Joken.ProgramId = "LU14" Then
+                If gusrFK26_Joken.PgId = "LU14" Then
                     ' This must stay paired with the LU14 check in the loop below; writing
                     ' SIME_YMD without this column throws.
                     .Tables("Zenkai").Columns.Add("SIME_YMD", GetType(String))
@@ -181,7 +181,7 @@ Module ReceivablesReport
             For i As Integer = 0 To drs.Length - 1
 
                 ' 締日
-                If gusrFK26_Joken.ProgramId = "LU14" Then drs(i).Item("SIME_YMD") = gusrFK26_Joken.SimeYmd
+                If gusrFK26_Joken.PgId = "LU14" Then drs(i).Item("SIME_YMD") = gusrFK26_Joken.SimeYmd
 
                 ' 前残
                 drs(i).Item("ZENZAN") = CDec(drs(i).Item("ST_SEZN_KIN")) + CDec(drs(i).Item("ZENKAI"))
@@ -330,9 +330,9 @@ Module ReceivablesReport
         strSQL.AppendLine("WHERE ")
         ' Only customers that are their own billing destination are taken from the master.
         strSQL.AppendLine(" M32.SEQSK_CD = M32.TOKSK_CD AND ")
-        strSQL.AppendLine(" M32.SIYO_KBN = " & enmMstTokskShiyo.Shiyou & " AND ")
-        strSQL.AppendLine(" M32.GENKAKE_FL = " & enmGenkake.Genka & " AND ")
-        strSQL.AppendLine(" M32.SIME_TYPE IN (" & enmSimeType.Juchu & ", " & enmSimeType.Dennpyo & ") AND ")
+        strSQL.AppendLine(" M32.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND ")
+        strSQL.AppendLine(" M32.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
+        strSQL.AppendLine(" M32.SIME_TYPE IN (" & genmSimeType.Tuki & ", " & genmSimeType.Syu & ") AND ")
         strSQL.AppendLine(" ((M32.SIME_YMD1 = " & iSimeYmd & ") OR (M32.SIME_YMD2 = " & iSimeYmd & ") OR (M32.SIME_YMD3 = " & iSimeYmd & ")")
 
         ' A SIME_YMD1 holding the weekday code computed above selects customers that close on that
@@ -355,9 +355,9 @@ Module ReceivablesReport
         strSQL.AppendLine(" INNER JOIN M32_TOKSK AS M32 ON ")
         strSQL.AppendLine("  (R12.SEQSK_CD = M32.TOKSK_CD AND M32.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" R12.KEIJO_FL = " & enmKeijyoFlg.KEIJYOZUMI & " AND ")
+        strSQL.AppendLine(" R12.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" R12.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
-        strSQL.AppendLine(" M32.SIME_TYPE IN (" & enmSimeType.Juchu & ", " & enmSimeType.Dennpyo & ") AND ")
+        strSQL.AppendLine(" M32.SIME_TYPE IN (" & genmSimeType.Tuki & ", " & genmSimeType.Syu & ") AND ")
         strSQL.AppendLine(" R12.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("GROUP BY ")
         strSQL.AppendLine(" R12.KAISYA_CD, R12.SEQSK_CD ")
@@ -402,7 +402,7 @@ Module ReceivablesReport
             End Select
 
             ' 不要請求書を含まない場合、
-            If .IncludeUnneeded = False Then
+            If .FuyoFukumu = False Then
                 strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.SEK_PRN_FL <> 0 ")
             End If
 
@@ -420,20 +420,20 @@ Module ReceivablesReport
 
             ' 請求先範囲
             'From
-            If .CustomerCodeFrom <> "" Then
+            If .SeqskCdFr <> "" Then
                 ' Codes compare as strings, so the range is lexical: with From "100" and To "20",
                 ' the code "150" is inside and "3" is outside.
-                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.TOKSK_CD >= '" & Replace(.CustomerCodeFrom, "'", "''") & "' ")
+                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.TOKSK_CD >= '" & Replace(.SeqskCdFr, "'", "''") & "' ")
             End If
 
             'To
-            If .CustomerCodeTo <> "" Then
-                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.TOKSK_CD <= '" & Replace(.CustomerCodeTo, "'", "''") & "' ")
+            If .SeqskCdTo <> "" Then
+                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.TOKSK_CD <= '" & Replace(.SeqskCdTo, "'", "''") & "' ")
             End If
 
             ' 得意先分類コード_1
-            If .BannerCode1 <> "" Then
-                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.TOKSK_BNR_CD1 = '" & Replace(.BannerCode1, "'", "''") & "' ")
+            If .TokskBnrCd1 <> "" Then
+                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.TOKSK_BNR_CD1 = '" & Replace(.TokskBnrCd1, "'", "''") & "' ")
             End If
 
             ' 営業担当者コード
@@ -467,8 +467,8 @@ Module ReceivablesReport
             End If
 
             ' 事業所コード
-            If .BusinessCode <> "" Then
-                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.JIGYOU_CD = '" & Replace(.BusinessCode, "'", "''") & "' ")
+            If .JigyouCd <> "" Then
+                strJogai.AppendLine(ReturnAnd(strJogai.ToString) & " M32.JIGYOU_CD = '" & Replace(.JigyouCd, "'", "''") & "' ")
             End If
 
         End With
@@ -565,7 +565,7 @@ Module ReceivablesReport
         strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON ")
         strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & enmKeijyoFlg.KEIJYOZUMI & " AND ")
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
         ' Lines dated on ST_SEZN_YMD itself are excluded, so only lines after the opening balance
         ' date are added to it. A customer with no M63 row gets eight spaces there, which compares
         ' lower than a digit string, so all of its history is counted.
@@ -575,7 +575,7 @@ Module ReceivablesReport
         strSQL.AppendLine(" RUI.SEIQ_YMD < '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
         ' Because DN is tested in WHERE, a line whose DENKU_CD has no C06_DENKU row is dropped
         ' even though the join is LEFT.
-        strSQL.AppendLine(" DN.GENKAKE_FL = " & enmGenkake.Genka & " AND ")
+        strSQL.AppendLine(" DN.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
         strSQL.AppendLine(" WK.TANID = '" & gstrTanmatu & "' AND WK.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("GROUP BY WK.SEQSK_CD ")
         strSQL.AppendLine(") AS A1 ON ")
@@ -615,13 +615,13 @@ Module ReceivablesReport
         strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON ")
         strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & enmKeijyoFlg.KEIJYOZUMI & " AND ")
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
 
         '-- 入金のデータ区分が「6」のデータ
         strSQL.AppendLine(" RUI.DEN_BNR_CD = '6' AND ")
-        strSQL.AppendLine(" DN.GENKAKE_FL = " & enmGenkake.Genka & " AND ")
+        strSQL.AppendLine(" DN.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
 
         strSQL.AppendLine(" WK.TANID = '" & gstrTanmatu & "' AND WK.KAISYA_CD = '" & gstrKaiCd & "' ")
         strSQL.AppendLine("GROUP BY WK.SEQSK_CD ")
@@ -654,7 +654,7 @@ Module ReceivablesReport
         strSQL.AppendLine(" LEFT JOIN R12_SEIQ AS RUI ON ")
         strSQL.AppendLine("  (RUI.SEQSK_CD = WK.SEQSK_CD AND RUI.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & enmKeijyoFlg.KEIJYOZUMI & " AND ")
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
 
@@ -698,10 +698,10 @@ Module ReceivablesReport
         strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON ")
         strSQL.AppendLine("  (DN.DENKU_CD = RUI.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & enmKeijyoFlg.KEIJYOZUMI & " AND ")
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
-        strSQL.AppendLine(" DN.GENKAKE_FL = " & enmGenkake.Genka & " AND ")
+        strSQL.AppendLine(" DN.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
 
         '-- 売上のデータ区分が「5」
         strSQL.AppendLine(" (RUI.DEN_BNR_CD = '5' OR ")
@@ -740,7 +740,7 @@ Module ReceivablesReport
         strSQL.AppendLine(" LEFT JOIN R12_SEIQ AS RUI ON ")
         strSQL.AppendLine("  (RUI.SEQSK_CD = WK.SEQSK_CD AND RUI.KAISYA_CD = '" & gstrKaiCd & "') ")
         strSQL.AppendLine("WHERE ")
-        strSQL.AppendLine(" RUI.KEIJO_FL = " & enmKeijyoFlg.KEIJYOZUMI & " AND ")
+        strSQL.AppendLine(" RUI.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD > WK.ST_SEZN_YMD AND ")
         strSQL.AppendLine(" RUI.SEIQ_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
 
@@ -879,16 +879,16 @@ Module ReceivablesReport
             strSQL.AppendLine(" INNER JOIN D12_URI_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
-            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & enmZeibun.CODE & " OR ZE.ZEIBUN = " & enmZeibun.CODE_KOTEI & ") ")
+            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & genmZeibun.Uri & " OR ZE.ZEIBUN = " & genmZeibun.Uri & ") ")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M09_TOKSK_HIN_INSATU AS INS ON INS.TOKSK_CD = H.TOKSK_CD AND INS.HIN_CD = B.HIN_CD AND INS.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSQL.AppendLine("WHERE ")
             ' Quotes in the customer code are doubled before it goes into the SQL literal.
             strSQL.AppendLine(" H.SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND  ")
-            strSQL.AppendLine(" H.KEIJO_FL = " & enmKeijyoFlg.KEIJYOZUMI & " AND ")
+            strSQL.AppendLine(" H.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
             strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
-            strSQL.AppendLine(" DN.GENKAKE_FL = " & enmGenkake.Genka & " AND ")
+            strSQL.AppendLine(" DN.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
 
             strSQL.AppendLine(" B.DENKU_CD <> '591' AND ")
 
@@ -981,13 +981,13 @@ Module ReceivablesReport
             strSQL.AppendLine(" INNER JOIN D72_NYUKN_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" INNER JOIN M32_TOKSK AS TK ON TK.TOKSK_CD = H.TOKSK_CD AND TK.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
-            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & enmZeibun.CODE & " OR ZE.ZEIBUN = " & enmZeibun.CODE_KOTEI & ") ")
+            strSQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & genmZeibun.Uri & " OR ZE.ZEIBUN = " & genmZeibun.Uri & ") ")
             strSQL.AppendLine(" LEFT JOIN M24_KOZA AS KZ ON KZ.KOZA_CD = B.KOZA_CD AND KZ.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine(" LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & gstrKaiCd & "' ")
             strSQL.AppendLine("WHERE ")
             strSQL.AppendLine(" H.SEQSK_CD = '" & Replace(PI_SeqskCd, "'", "''") & "' AND  ")
             strSQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
-            strSQL.AppendLine(" DN.GENKAKE_FL = " & enmGenkake.Genka & " AND ")
+            strSQL.AppendLine(" DN.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
             strSQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSQL.AppendLine(" ORDER BY ")
@@ -1044,46 +1044,46 @@ Module ReceivablesReport
     ''' </summary>
     Public Structure Fk26Joken
 
-        Public ProgramId As String
+        Public PgId As String
         Public SimeYmd As String
         Public HakkoKbn As enmFk26HakkoKbn
         Public onlyPreSime As Boolean
         Public WRRenkeiOnly As Boolean
         Public gokeiUriOnly As Boolean
-        Public IncludeUnneeded As Boolean
+        Public FuyoFukumu As Boolean
         Public NyukinGrpKbn As String
-        Public CustomerCodeFrom As String
-        Public CustomerCodeTo As String
-        Public BannerCode1 As String
+        Public SeqskCdFr As String
+        Public SeqskCdTo As String
+        Public TokskBnrCd1 As String
         Public TanCd As String
         Public TokskKbn1 As String
         Public TokskKbn2 As String
         Public TokskKbn3 As String
         Public TokskKbn4 As String
         Public TokskKbn5 As String
-        Public BusinessCode As String
+        Public JigyouCd As String
         Public Jogai As enmFk26Jogai
 
         Public Sub Initialize()
 
-            ProgramId = ""
+            PgId = ""
             SimeYmd = ""
             HakkoKbn = enmFk26HakkoKbn.All
             onlyPreSime = False
             WRRenkeiOnly = False
             gokeiUriOnly = False
-            IncludeUnneeded = False
+            FuyoFukumu = False
             NyukinGrpKbn = ""
-            CustomerCodeFrom = ""
-            CustomerCodeTo = ""
-            BannerCode1 = ""
+            SeqskCdFr = ""
+            SeqskCdTo = ""
+            TokskBnrCd1 = ""
             TanCd = ""
             TokskKbn1 = ""
             TokskKbn2 = ""
             TokskKbn3 = ""
             TokskKbn4 = ""
             TokskKbn5 = ""
-            BusinessCode = ""
+            JigyouCd = ""
             Jogai = enmFk26Jogai.None
 
         End Sub

@@ -1,7 +1,7 @@
 Imports FarPoint.Win.Spread.CellType
 
 Partial Public Class OperationSettingsForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "変数定義"
     Private Enum MyMode

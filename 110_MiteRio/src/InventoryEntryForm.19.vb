@@ -6,7 +6,7 @@ Imports MimeKit
 
 
 Partial Public Class InventoryEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     '種類計算（自動計算）
     Private Sub AutoCalc_Jur(ByVal PI_TaniJur As Decimal, ByVal PI_Sur As Decimal, ByRef PO_Jur As Decimal)

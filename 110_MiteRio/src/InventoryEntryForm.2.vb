@@ -4,7 +4,7 @@ Imports GrapeCity.Win.Editors.Fields '専用テキストボックスを使うの
 Imports GrapeCity.Win.Editors.Design '専用テキストボックスを使うのに必要です。
 
 Partial Public Class InventoryEntryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "変数定義（Make new ...）"
     ''' <summary>

@@ -1,5 +1,5 @@
 Partial Class ProductionInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtEditorStr_Nm As MiteRio.Ctl_GcColorText
     Friend WithEvents bgwKick_WithWait As System.ComponentModel.BackgroundWorker

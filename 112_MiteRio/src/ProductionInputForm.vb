@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class ProductionInputForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -11,7 +11,7 @@ Imports MiteRio.MDL_LS03_XLS
 
 
 Partial Public Class PurchaseDetailForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
 #Region "XLS仕入明細表を出力"
 

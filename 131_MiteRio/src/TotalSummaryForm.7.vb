@@ -1,5 +1,5 @@
 Partial Public Class TotalSummaryForm
-    Inherits MiteRio.CommonFormBase
+    Inherits FRM_COM01_001
 
     '------------------------------------------------------------------------------------------------------------------------'
     ' イベント：集計項目１の項目「変更」時

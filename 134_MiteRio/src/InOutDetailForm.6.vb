@@ -5,7 +5,7 @@ Imports MiteRio.MDL_LZ01_Main
 Imports MiteRio.MovementReportModule
 
 Partial Public Class InOutDetailForm
-    Inherits MiteRio.BaseReportForm
+    Inherits FRM_COM01_001
 
 #Region "メンバ定数"
     '***** メンバー定数 *******************************************************

@@ -1,5 +1,5 @@
 Partial Class CustomerEntryForm
-    Inherits MiteRio.BaseForm '<<---[Form]の基底クラスをBaseFormにする
+    Inherits FRM_COM01_001 '<<---[Form]の基底クラスをBaseFormにする
 
     Friend WithEvents lblCurrentName As System.Windows.Forms.Label
     Friend WithEvents btnUrl As System.Windows.Forms.Button

@@ -1,5 +1,5 @@
 Partial Class CustomerEntryForm
-    Inherits MiteRio.BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents Label56 As Label
     Friend WithEvents Label55 As Label

@@ -1,5 +1,5 @@
 Partial Class CustomerEntryForm
-    Inherits MiteRio.BaseForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents lblItiranHinBnr2 As System.Windows.Forms.Label
     Friend WithEvents lblItiranHinBnr1 As System.Windows.Forms.Label

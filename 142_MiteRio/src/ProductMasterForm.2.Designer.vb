@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtHinKbn1 As MiteRio.Ctl_GcColorText
     Friend WithEvents Panel2 As System.Windows.Forms.Panel

@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents cboGenkaHou As Ctl_GcColorCombo
     Friend WithEvents Label33 As Label

@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtFindHinBnrCd1 As Ctl_GcCdBox
     Friend WithEvents lblItiranHinBnr1 As System.Windows.Forms.Label

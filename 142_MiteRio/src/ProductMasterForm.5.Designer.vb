@@ -1,5 +1,5 @@
 Partial Class ProductMasterForm
-    Inherits MiteRio.BaseEntryForm
+    Inherits FRM_COM01_001
 
     Friend WithEvents txtJurUriTnk3_Nuki As MiteRio.Ctl_GcColorNum
     Friend WithEvents txtJurUriTnk2_Nuki As MiteRio.Ctl_GcColorNum
