@@ -224,6 +224,15 @@ Public Module Com06
         Return PI_Kin.ToString("#,##0", m_inv)
     End Function
 
+    ''' <summary>数字の文字列を 3 桁区切りにする。小数部は書かれた桁のまま（例 "1234.50" → "1,234.50"）</summary>
+    Public Function ToCurrency(ByVal PI_Kin As String) As String
+        Dim s As String = If(PI_Kin, "").Replace(",", "").Trim
+        Dim sign As String = If(s.StartsWith("-"), "-", "")
+        s = s.TrimStart("-"c)
+        Dim p As Integer = If(s.IndexOf("."c) < 0, s.Length, s.IndexOf("."c))
+        Return sign & ToCurrency(Decimal.Parse("0" & s.Substring(0, p), m_inv)) & s.Substring(p)
+    End Function
+
     ''' <summary>Shift-JIS でのバイト数</summary>
     Public Function GetByteLength(ByVal PI_Str As String) As Integer
         If PI_Str Is Nothing Then Return 0

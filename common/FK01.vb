@@ -18,6 +18,7 @@ Public Module FK01
 
 #Region "定数・列挙型"
     Public Const RTN_OK As Integer = 0
+    Public Const RTN_ERR As Integer = -255
     Public Const RTN_ERR_EXCEPTION As Integer = -255
 
     Public Const RC_SUB_NORMAL_END As Integer = 0

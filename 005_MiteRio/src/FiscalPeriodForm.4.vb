@@ -43,7 +43,7 @@ Partial Public Class FiscalPeriodForm
             If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "TokJigyouCd", strIniVal) = 0) Then
                 ' Only a zero result from the read replaces the condition, so a missing key or
                 ' failed read keeps the branch code m_Joken already holds.
-                m_Joken.TokJigyouCd = strIniVal
+                m_Joken.BusinessCode = strIniVal
             End If
 
             lngFncRtn = 0
@@ -86,7 +86,7 @@ Partial Public Class FiscalPeriodForm
         Try
 
             '得意先事業所CD
-            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "TokJigyouCd", m_Joken.TokJigyouCd)
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "TokJigyouCd", m_Joken.BusinessCode)
 
             lngFncRtn = 0
 

@@ -516,7 +516,7 @@ Partial Public Class FiscalPeriodForm
 
             ' This must run after ReadIni, which fills m_Joken, and after the office combo was
             ' filled above. Otherwise the saved office has nothing to match.
-            FK04_GetComboSelectIndex(cboTokJigyou, m_Joken.TokJigyouCd, True, -1, 0)
+            FK04_GetComboSelectIndex(cboTokJigyou, m_Joken.BusinessCode, True, -1, 0)
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is this constructor. The message therefore names

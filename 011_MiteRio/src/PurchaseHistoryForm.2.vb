@@ -14,7 +14,7 @@ Partial Public Class PurchaseHistoryForm
     '仕入先
 
     '通貨
-    Private _tukaList As New List(Of MDL_FK25.CurrencyInfo)
+    Private _tukaList As New List(Of MDL_FK25.gtypFK25Tuka)
 
     '履歴
     Private m_Rireki As New List(Of PurchaseHeader)

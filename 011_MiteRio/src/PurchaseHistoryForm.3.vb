@@ -148,7 +148,7 @@ Partial Public Class PurchaseHistoryForm
 #Region "伝票箱"
     Private Sub txtDenNo_KeyDown(sender As Object, e As KeyEventArgs) _
     Handles txtDenNo.KeyDown
-        Dim fk03WinSir As New List(Of FK03Sir.PurchaseRecord)      '参照処理
+        Dim fk03WinSir As New List(Of FK03Sir.gtypFK03Sir)      '参照処理
         Dim nRtn As Integer
         Select Case e.KeyCode
             Case Keys.Enter
@@ -229,7 +229,7 @@ Partial Public Class PurchaseHistoryForm
         Const PROC_NAME As String = "txtDenNo_Validating"
         Dim sErrMsg1 As String = ""
         Dim fRtn As Integer
-        Dim fk03WinSir As New List(Of FK03Sir.PurchaseRecord)      '参照処理
+        Dim fk03WinSir As New List(Of FK03Sir.gtypFK03Sir)      '参照処理
         ' This only runs for user edits. Numbers set from the lookup have Modified reset to False,
         ' so they are not queried a second time.
         If txtDenNo.Modified Then

@@ -94,7 +94,7 @@ Partial Public Class PurchaseHistoryForm
     ''' returns 0, otherwise -255. Errors are shown here in a message box and are not passed to the
     ''' caller.
     ''' </summary>
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of FK03Sir.PurchaseRecord), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of FK03Sir.gtypFK03Sir), ByRef PO_SelIdx As Integer) As Integer
         Dim nRet As Integer = -255
         Const sErrTitle As String = "仕入更新履歴照会"
         Dim sErrMsg As String = ""

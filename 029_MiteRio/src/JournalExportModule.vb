@@ -93,7 +93,7 @@ Partial Module JournalExportModule
     Private m_Step_WriteTxt As typStepInfo
 
     '課税区分マスタ情報
-    Private m_KazeiAll() As MDL_FK14.TaxRateRecord
+    Private m_KazeiAll() As MDL_FK14.gtypFK14Kazei
 
     ''' <summary>
     ''' These texts are shown by ProcessingForm in the order listed. Keep them in step with the

@@ -61,7 +61,7 @@ Public Class LicenseAddExtendForm
                 pnlAdd.Dock = DockStyle.Fill
                 pnlExtend.Visible = False
             Else
-                lblExt_fkLisId.Text = LicenseService.m_usrKeyExtend.fkLisID
+                lblExt_fkLisId.Text = LicenseService.m_usrKeyExtend.LicenseId
                 lblExt_LicenceOld.Text = LicenseService.m_usrKeyExtend.key_old
                 lblExt_YukoLimitYmd_Old.Text = LicenseService.m_usrKeyExtend.yukoLimitYmd_old
                 lblExt_StartYmd_Old.Text = LicenseService.m_usrKeyExtend.startYmd_old

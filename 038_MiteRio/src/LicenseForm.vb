@@ -324,7 +324,7 @@ Exit_Sub:
                 m_usrKeyExtend.Initialize()
 
                 '延長する旧情報をセット
-                m_usrKeyExtend.fkLisID = spdMain_Sheet1.Cells(e.Row, enmCol.FkRisID).Text.Trim()            'FK端末ID
+                m_usrKeyExtend.LicenseId = spdMain_Sheet1.Cells(e.Row, enmCol.FkRisID).Text.Trim()            'FK端末ID
                 m_usrKeyExtend.key_old = spdMain_Sheet1.Cells(e.Row, enmCol.LicenseKey).Text.Trim()         'キー旧情報
                 m_usrKeyExtend.startYmd_old = spdMain_Sheet1.Cells(e.Row, enmCol.StartYmd).Text.Trim()      '旧開始日 2018.4.10
                 m_usrKeyExtend.yukoLimitYmd_old = spdMain_Sheet1.Cells(e.Row, enmCol.YukoLimitYmd).Text.Trim()      '旧有効期限 2018.4.10

@@ -12,6 +12,7 @@ Module MDL_M50_Main
     ''' </summary>
     Private m_mutex As Mutex                                '多重起動チェック
     Public m_clsSouko As CLS_M50_Souko                      'M50_SOUKO用CLS
+    Public m_clsHin As CLS_M52_Hin                          'M52_HIN(倉庫別商品)用CLS
     Public m_listSoukoKbn As New List(Of MstDef.gtypValList) '倉庫種類一覧リスト
     Public m_listSiyoKbn As New List(Of MstDef.gtypValList)  '使用区分一覧リスト
 

@@ -93,7 +93,7 @@ Partial Public Class WarehouseMasterForm
             ' even after an error.
             SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.InUse)
 
-            Dim wForm As New WarehouseDetailForm
+            Dim wForm As New FRM_M53_001
 
             Select Case m_curTaisyo
 

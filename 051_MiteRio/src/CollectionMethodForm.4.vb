@@ -431,7 +431,7 @@ Partial Public Class CollectionMethodForm
         Dim cntLp As Integer
         Dim row As Integer = -1
         Dim col As Integer = -1
-        Dim selKaisyu As CollectionMethodRepository.CollectionMethodRecord = Nothing
+        Dim selKaisyu As CLS_M23_Kaisyu.gtypKaisyu = Nothing
         Dim rtn As Integer = -255
 
         'ルール　①前回の区分+１が今回の下限額となる　②最上段の場合前回の区分は不要
@@ -652,8 +652,8 @@ Partial Public Class CollectionMethodForm
     Private Function KousinKaisyu() As Integer
 
         Dim strErrMsg As String = ""
-        Dim kaisyuList As New List(Of CollectionMethodRepository.CollectionMethodRecord)
-        Dim wRec As CollectionMethodRepository.CollectionMethodRecord = Nothing
+        Dim kaisyuList As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
+        Dim wRec As CLS_M23_Kaisyu.gtypKaisyu = Nothing
         Dim LineCnt As Integer = 0
         Dim MAXCNTER As Integer = 0
         Dim rtn As Integer = -255
@@ -759,14 +759,14 @@ Partial Public Class CollectionMethodForm
     '       -255:エラー
     '       0 :正常
     '**********************************************************************
-    Private Function KaisyuWriteList(ByRef PI_WriteData As List(Of CollectionMethodRepository.CollectionMethodRecord), _
+    Private Function KaisyuWriteList(ByRef PI_WriteData As List(Of CLS_M23_Kaisyu.gtypKaisyu), _
                                      ByRef PO_ErrMsg As String) As Integer
 
         Dim cntLp As Integer
         Dim isBeginTranFlg As Boolean
         Dim callRtn As Integer
         Dim mode As MstDef.defKousin
-        Dim wRec As CollectionMethodRepository.CollectionMethodRecord = Nothing
+        Dim wRec As CLS_M23_Kaisyu.gtypKaisyu = Nothing
         Dim rtn As Integer = -255
 
         Try

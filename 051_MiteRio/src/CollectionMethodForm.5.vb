@@ -342,7 +342,7 @@ Partial Public Class CollectionMethodForm
             'DataSetインスタンス生成
             RtnDs = New DataSet
 
-            Dim clskaisyu As CollectionMethodRepository = m_clsKaisyu    'クラス
+            Dim clskaisyu As CLS_M23_Kaisyu = m_clsKaisyu    'クラス
             Dim wkstr As String = ""
 
             iRtn = clskaisyu.GetKaisyu(RtnDs, wkstr, PO_ErrMsg, "", 0)

@@ -10,7 +10,7 @@ Partial Public Class CollectionMethodForm
 
     Inherits FRM_COM01_001
 
-    Private m_kaisyuData As List(Of CollectionMethodRepository.CollectionMethodRecord)
+    Private m_kaisyuData As List(Of CLS_M23_Kaisyu.gtypKaisyu)
     Private m_curRow As Integer
     Private m_curCol As Integer
     Private m_curEditor As Control
@@ -90,8 +90,8 @@ Partial Public Class CollectionMethodForm
             If SetSpdDefine_Kobetu() <> 0 Then Exit Sub
             If SetSpdDefine_Itiran() <> 0 Then Exit Sub
 
-            MDL_M23_Main.m_clsKaisyu = New CollectionMethodRepository(gcnnMain)
-            m_kaisyuData = New List(Of CollectionMethodRepository.CollectionMethodRecord)
+            MDL_M23_Main.m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)
+            m_kaisyuData = New List(Of CLS_M23_Kaisyu.gtypKaisyu)
 
             Call MakeSentakuList()
 
@@ -183,9 +183,9 @@ Partial Public Class CollectionMethodForm
         If btnF5.Enabled = True Then
             If MessageBox.Show("終了してよろしいですか？", "回収・支払方法登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
                 e.Cancel = True
-                ' Outside Init and Itiran mode the detail entry is showing, so focus goes back to
+                ' Outside Init mode (the list) the detail entry is showing, so focus goes back to
                 ' txtNm instead of the list.
-                If (m_mode <> MyMode.Init) And (m_mode <> MyMode.Itiran) Then
+                If m_mode <> MyMode.Init Then
                     Me.ActiveControl = Me.txtNm
                 Else
                     Me.ActiveControl = Me.spdItiran

@@ -77,7 +77,7 @@ Module MDL_M23_Main
     ''' <summary>
     ''' 画面操作クラス
     ''' </summary>
-    Public m_clsKaisyu As CollectionMethodRepository
+    Public m_clsKaisyu As CLS_M23_Kaisyu
 
     ''' <summary>
     ''' 権限無し:False 権限有り:True

@@ -78,7 +78,7 @@ Partial Public Class VoucherEntryForm
         chkKariBmnFl.GotFocus, _
         DebitAuxiliaryText.GotFocus, _
         txtBangou.GotFocus, _
-        txtTekiyou.GotFocus, _
+        DescriptionText.GotFocus, _
         txtKariZei.GotFocus, _
         txtKariGak.GotFocus, _
         txtMemo.GotFocus, _
@@ -140,7 +140,7 @@ Partial Public Class VoucherEntryForm
         txtKariBmn.ModifiedChanged, _
         DebitAuxiliaryText.ModifiedChanged, _
         txtBangou.ModifiedChanged, _
-        txtTekiyou.ModifiedChanged, _
+        DescriptionText.ModifiedChanged, _
         txtKariZei.ModifiedChanged, _
         txtKariGak.ModifiedChanged, _
         txtMemo.ModifiedChanged, _
@@ -250,7 +250,7 @@ Partial Public Class VoucherEntryForm
         txtKariZeiKbn.Validating, _
         txtKariBmn.Validating, _
         DebitAuxiliaryText.Validating, _
-        txtTekiyou.Validating, _
+        DescriptionText.Validating, _
         txtMemo.Validating, _
         txtKasiZeiKbn.Validating, _
         txtKasiBmn.Validating, _

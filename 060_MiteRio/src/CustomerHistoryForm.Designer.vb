@@ -512,7 +512,7 @@ Partial Class CustomerHistoryForm
         Me.txtCd.orgNeedKeyDownSansyo = True
         Me.txtCd.orgNeedValidCheck = False
         Me.txtCd.orgNeedZaikoYou = False
-        Me.txtCd.orgSiyoFlg = CommonCodes.UsageFlag.SiyoAll
+        Me.txtCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.GcShortcut1.SetShortcuts(Me.txtCd, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.F2}, New Object() {Me.txtCd}, New String() {"ShortcutClear"}))
         Me.txtCd.Size = New System.Drawing.Size(120, 19)

@@ -40,4 +40,12 @@ Public Module Com01Def
     Public C_sqlTimeout As Integer = 90
     ''' <summary>ロックタイムアウト時間</summary>
     Public C_lockTimeout As Integer = 9000
+    ''' <summary>処理結果 0:正常、15:該当なし、負:エラー</summary>
+    Public Const C_NORMAL As Integer = 0
+    Public Const C_NOTHING As Integer = 15
+    Public Const C_ERROR As Integer = -255
+    Public Const C_DBDOUBLE As Integer = -253
+    Public Const C_LOCK As Integer = -252
+    Public Const C_ERR_RETRY_MINUS100 As Integer = -100
+    Public Const C_ERR_MAXRETRY_MINUS150 As Integer = -150
 End Module

@@ -1530,6 +1530,11 @@ Public Module FKDef
         Sonota = 9
     End Enum
 
+    Public Enum genmHaifuSumiFl As Integer
+        Mi = 0
+        Sumi = 1
+    End Enum
+
     Public Enum genmHinSyuSiyo As Integer
         SiyoOff = 0
         SiyoOn = 1
@@ -1545,6 +1550,7 @@ Public Module FKDef
     ''' No member is 0, so a value left at its default is neither Karibarai nor Kariuke.
     ''' </summary>
     Public Enum genmHukbn As Integer
+        Common = 0
         Karibarai = 1
         Kariuke = 2
     End Enum

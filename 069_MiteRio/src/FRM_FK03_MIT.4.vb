@@ -202,7 +202,7 @@ Partial Public Class FRM_FK03_MIT
                 For i As Integer = 0 To selsFk0301Spd.Length - 1
                     With selsFk0301Spd(i)
                         For nRow = .Row To .Row + .RowCount - 1
-                            SetToStruct(m_ds.Tables(0).Rows(nRow), SelValue)
+                            FK03Mit.SetToStruct(m_ds.Tables(0).Rows(nRow), SelValue)
                             FK03Mit.m_SansyoInfo.SelLst.Add(SelValue)
                         Next
                     End With
@@ -216,7 +216,7 @@ Partial Public Class FRM_FK03_MIT
                     Exit Sub
                 End If
 
-                SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), SelValue)
+                FK03Mit.SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), SelValue)
                 FK03Mit.m_SansyoInfo.SelLst.Add(SelValue)
             End If
 

@@ -111,7 +111,7 @@ Public Class FRM_M53_002
         ' One handler serves both buttons. The sender's Name decides between Excel and text
         ' output, so renaming btnExcel would silently send it down the text path.
         Dim strErrMsg As String = ""
-        Dim frmInput As FRM_FK09_001 = Nothing
+        Dim frmInput As MasterOutputForm = Nothing
 
         Try
 
@@ -125,9 +125,9 @@ Public Class FRM_M53_002
             '1.項目選択フォーム起動
             '-------------------------
             If CType(sender, Control).Name = "btnExcel" Then
-                frmInput = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "倉庫別商品登録")
+                frmInput = New MasterOutputForm(MstDef.defMstOutListType.Excel, "倉庫別商品登録")
             Else
-                frmInput = New FRM_FK09_001(MstDef.defMstOutListType.Text, "倉庫別商品登録")
+                frmInput = New MasterOutputForm(MstDef.defMstOutListType.Text, "倉庫別商品登録")
             End If
             '出力項目リスト作成
             CreateKoumokuList(frmInput.m_List)
@@ -161,7 +161,7 @@ Public Class FRM_M53_002
 
                 If Com08.COM08_RunMacro(FK01.gstrXlsDirNm, C_LST_FMT_FILENM, C_LST_EXP_MACRO_NM, frmInput.m_FileName, strErrMsg, {strFmtTxtFile}) <> 0 Then Exit Try
             Else
-                If MakeTxt(frmInput.m_SelCol, frmInput.m_FileName, frmInput.m_ColTitle, frmInput.m_Kugiri, frmInput.m_Kakomi, strErrMsg) < 0 Then Exit Try
+                If MakeTxt(frmInput.m_SelCol, frmInput.m_FileName, frmInput.m_ColTitle, frmInput.Delimiter, frmInput.m_Kakomi, strErrMsg) < 0 Then Exit Try
                 ' Only the text path reports success here; the Excel path shows nothing on
                 ' success.
                 MessageBox.Show("出力しました", "倉庫別商品登録", MessageBoxButtons.OK)
@@ -358,7 +358,7 @@ Public Class FRM_M53_002
             '//////////////////////////////////////////////////
             dsData = New DataSet
             Dim intDSRet As Integer
-            With MDL_M53_Main.m_clsHin
+            With MDL_M50_Main.m_clsHin
                 intDSRet = .GetSoukoHin(txtHinCdFrom.Text, txtHinCdTo.Text, txtSoukoCd.Text, dsData, strIniHin, PO_ErrMsg)
             End With
             ' A negative result keeps whatever message the call placed in PO_ErrMsg. A result of
@@ -543,7 +543,7 @@ Public Class FRM_M53_002
             '//////////////////////////////////////////////////
             dsData = New DataSet
             Dim intDSRet As Integer
-            With MDL_M53_Main.m_clsHin
+            With MDL_M50_Main.m_clsHin
                 intDSRet = .GetSoukoHin(txtHinCdFrom.Text, txtHinCdTo.Text, txtSoukoCd.Text, dsData, strIniHin, PO_ErrMsg)
             End With
             Select Case intDSRet

@@ -341,7 +341,7 @@ Public Class frmDelDenData
                 Case Else
                     'データがないかエラーの場合処理中断
                     PO_ErrMsg = "ワークテーブル名の取得に失敗しました"
-                    Exit Function
+                    Return rtn
             End Select
 
         Catch ex As Exception
@@ -390,7 +390,7 @@ Public Class frmDelDenData
             '------------------
             If FK01.gcnnMain.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                Exit Function
+                Return rtn
             End If
             ' This is set only after BeginTrans succeeds, so Finally never rolls back a
             ' transaction that was not opened.
@@ -409,7 +409,7 @@ Public Class frmDelDenData
 
             If FK01.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
                 PO_ErrMsg = "採番管理マスタ親の初期化に失敗しました"
-                Exit Function
+                Return rtn
             End If
 
             '------------------
@@ -426,7 +426,7 @@ Public Class frmDelDenData
 
             If FK01.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
                 PO_ErrMsg = "採番管理マスタ子の初期化に失敗しました"
-                Exit Function
+                Return rtn
             End If
 
             '------------------
@@ -452,7 +452,7 @@ Public Class frmDelDenData
 
                 If FK01.gcnnMain.RunSql(L_Sql.ToString(), 0) <> 0 Then
                     PO_ErrMsg = "データの削除に失敗しました（テーブル名：" & m_sDenLst(i) & "）"
-                    Exit Function
+                    Return rtn
                 End If
             Next
 

@@ -75,7 +75,8 @@ Partial Public Class frmSysMenu
 
             'タブの余白分だけ高さを調整
             Me.Height = Me.Height - (tabMenu.Size.Height - tabMenu.TabPages(0).Size.Height)
-            ' Both side panels start closed; width 0 is what the toggle handlers test for.
+            ' Both side panels start closed; the toggle handlers test Visible (a hidden panel's
+            ' width of 0 does not stay under Mono, whose window keeps its last size).
             pnlDoc.Width = 0
             pnlDoc.Visible = False
             pnlInfo.Width = 0
@@ -708,7 +709,7 @@ Partial Public Class frmSysMenu
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint, True)
 
         '閉じている状態
-        If pnlDoc.Width = 0 Then
+        If Not pnlDoc.Visible Then
             Me.btnUriDoc.Text = "管理帳票　《"
             Me.btnSirDoc.Text = "管理帳票　《"
             Me.btnGaiDoc.Text = "管理帳票　《"

@@ -337,15 +337,15 @@ Partial Public Class frmSysMenu
 
             '---- V.041 ----------->>>>>
             'Inputman v34対応
-            If pnlDoc.Width <> 0 Then
-                ' Zeroing the width first makes the Width <> 0 guards true only once, so the form
+            If pnlDoc.Visible Then
+                ' Hiding the panel makes the Visible guards true only once, so the form
                 ' shrinks by the stored panel width a single time. C_npnlDocWidth must hold the
                 ' panel's width from before it was zeroed.
                 pnlDoc.Width = 0
                 Me.Width = Me.Width - C_npnlDocWidth
                 pnlDoc.Visible = False
             End If
-            If pnlInfo.Width <> 0 Then
+            If pnlInfo.Visible Then
                 pnlInfo.Width = 0
                 ' Same one-time shrink for the info panel, using C_npnlInfoWidth.
                 Me.Width = Me.Width - C_npnlInfoWidth

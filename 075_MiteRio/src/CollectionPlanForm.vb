@@ -225,7 +225,7 @@ Public Class CollectionPlanForm
                 AfterClosingReceiptCombo.Tag = 0
             End If
 
-            ' m_Joken must be initialised before its Tyohyo and JigyouCd are read below.
+            ' m_Joken must be initialised before its Kind and BusinessCode are read below.
             m_Joken.Initialize()
             ReadIni()
 
@@ -241,19 +241,19 @@ Public Class CollectionPlanForm
             If SetSpdDefine() <> 0 Then Exit Sub
 
             txtSiteiYm.Text = Format(Now(), "yyyyMM")
-            If m_Joken.Tyohyo = ReportKind.Forecast Then
+            If m_Joken.Kind = ReportKind.Forecast Then
                 radMarkYotei.Checked = True
-            ElseIf m_Joken.Tyohyo = ReportKind.Jisseki Then
+            ElseIf m_Joken.Kind = ReportKind.Jisseki Then
                 radMarkJisseki.Checked = True
             End If
 
             FK04_SetCombo_Jigyou(True, wstrMsg, BusinessOfficeCombo)
 
-            ' Tags 0 and 1 are the values saved under the NYU key and passed on as m_Joken.Nyu.
+            ' Tags 0 and 1 are the values saved under the NYU key and passed on as m_Joken.ReceiptType.
             AfterClosingReceiptCombo.AddList("本日まで", 0)
             AfterClosingReceiptCombo.AddList("対象年月前月末まで", 1)
 
-            FK04_GetComboSelectIndex(BusinessOfficeCombo, m_Joken.JigyouCd, True, 0, 0)
+            FK04_GetComboSelectIndex(BusinessOfficeCombo, m_Joken.BusinessCode, True, 0, 0)
             FK04_GetComboSelectIndex(AfterClosingReceiptCombo, AfterClosingReceiptCombo.Tag, True, 0, 0)
 
             txtTanCd.Text = ""
@@ -707,36 +707,36 @@ ErrExit:
         Dim wintRtn As Integer = -255      ' 戻り値
 
         Try
-            m_Joken.YoteiYmd = Trim(txtSiteiYm.Text)
+            m_Joken.ForecastYmd = Trim(txtSiteiYm.Text)
 
             ' ZenYoteiGessyo is the month before the target, as date text with the slashes
             ' removed, so its layout follows the current culture's short date. With a yyyy/MM/dd
             ' pattern it begins with that month's yyyyMM, and ZenYoteiMatu is that yyyyMM followed
             ' by 99.
-            m_Joken.ZenYoteiGessyo = Replace(DateAdd(DateInterval.Month, -1, Com06_DayFmt(txtSiteiYm.Text)), "/", "")
+            m_Joken.ZenYoteiGessyo = Replace(DateAdd(DateInterval.Month, -1, CDate(Com06_DayFmt(txtSiteiYm.Text))), "/", "")
             m_Joken.ZenYoteiMatu = m_Joken.ZenYoteiGessyo.Substring(0, 6) & "99"
 
             ' The callers use this method only when radMarkYotei is checked. ShowData and
-            ' PrintCommon choose the layout from Tyohyo, so it must be set before either of them
+            ' PrintCommon choose the layout from Kind, so it must be set before either of them
             ' runs.
             If radMarkYotei.Checked = True Then
-                m_Joken.Tyohyo = ReportKind.Forecast
+                m_Joken.Kind = ReportKind.Forecast
             Else
-                m_Joken.Tyohyo = ReportKind.Jisseki
+                m_Joken.Kind = ReportKind.Jisseki
             End If
 
             ' Each combo must have a selection; a Nothing SelectedItem throws and is reported
             ' below.
-            m_Joken.JigyouCd = BusinessOfficeCombo.SelectedItem.Tag
-            m_Joken.Nyu = AfterClosingReceiptCombo.SelectedItem.Tag
+            m_Joken.BusinessCode = BusinessOfficeCombo.SelectedItem.Tag
+            m_Joken.ReceiptType = AfterClosingReceiptCombo.SelectedItem.Tag
 
             m_Joken.TanCd = Trim(txtTanCd.Text)
 
             ' The receipt group is passed as the item's display text, not its Tag.
             m_Joken.NyukinGrpKbn = cboNyukinGrpKbn.SelectedItem.Text.Trim
 
-            m_Joken.SeqskCdFr = BillingCodeFromBox.Text.Trim
-            m_Joken.SeqskCdTo = BillingCodeToBox.Text.Trim
+            m_Joken.SlipCodeFrom = BillingCodeFromBox.Text.Trim
+            m_Joken.SlipCodeTo = BillingCodeToBox.Text.Trim
 
             m_frmSyori.SetBarValue(1, 0, 0)
 
@@ -791,27 +791,27 @@ ErrExit:
 
         Try
 
-            m_Joken.ZenYoteiGessyo = Replace(DateAdd(DateInterval.Month, -1, Com06_DayFmt(txtSiteiYm.Text)), "/", "")
+            m_Joken.ZenYoteiGessyo = Replace(DateAdd(DateInterval.Month, -1, CDate(Com06_DayFmt(txtSiteiYm.Text))), "/", "")
             m_Joken.ZenYoteiMatu = m_Joken.ZenYoteiGessyo.Substring(0, 6) & "99"
 
-            m_Joken.Tyohyo = ReportKind.Jisseki
-            m_Joken.YoteiTuki = Trim(txtSiteiYm.Text)
+            m_Joken.Kind = ReportKind.Jisseki
+            m_Joken.ForecastMonth = Trim(txtSiteiYm.Text)
 
-            m_Joken.JigyouCd = BusinessOfficeCombo.SelectedItem.Tag
-            m_Joken.Nyu = AfterClosingReceiptCombo.SelectedItem.Tag
+            m_Joken.BusinessCode = BusinessOfficeCombo.SelectedItem.Tag
+            m_Joken.ReceiptType = AfterClosingReceiptCombo.SelectedItem.Tag
 
             m_Joken.TanCd = Trim(txtTanCd.Text)
 
             m_Joken.NyukinGrpKbn = cboNyukinGrpKbn.SelectedItem.Text.Trim
 
-            m_Joken.SeqskCdFr = BillingCodeFromBox.Text.Trim
+            m_Joken.SlipCodeFrom = BillingCodeFromBox.Text.Trim
 
-            m_Joken.SeqskCdTo = BillingCodeToBox.Text.Trim
+            m_Joken.SlipCodeTo = BillingCodeToBox.Text.Trim
 
-            Dim hiduke As Date = New Date(m_Joken.YoteiTuki.Substring(0, 4), m_Joken.YoteiTuki.Substring(4, 2), 1)
+            Dim hiduke As Date = New Date(m_Joken.ForecastMonth.Substring(0, 4), m_Joken.ForecastMonth.Substring(4, 2), 1)
             ' yyyyMM text becomes yyyy年MM月回収実績, which KaiPage prints as **回収実績タイトル. The month text
             ' needs at least six characters; shorter text throws and is reported below.
-            m_titleJissekiMon = m_Joken.YoteiTuki.Substring(0, 4) & "年" & m_Joken.YoteiTuki.Substring(4, 2) & "月回収実績"
+            m_titleJissekiMon = m_Joken.ForecastMonth.Substring(0, 4) & "年" & m_Joken.ForecastMonth.Substring(4, 2) & "月回収実績"
 
             m_frmSyori.SetBarValue(1, 0, 0)
 
@@ -879,7 +879,7 @@ ErrExit:
 
         Try
             '出力帳票の判定
-            Select Case m_Joken.Tyohyo
+            Select Case m_Joken.Kind
                 Case ReportKind.Forecast
                     'some 帳票にめり込まないよう、処理を一番最後にって案がある・・
                     spdMain.Sheets(0).Visible = True
@@ -907,7 +907,7 @@ ErrExit:
             End Select
 
             For i As Integer = 0 To m_ds.Tables.Count - 1
-                Select Case m_Joken.Tyohyo
+                Select Case m_Joken.Kind
                     Case ReportKind.Forecast
                         Dim copysheet As SheetView = Nothing
 
@@ -970,7 +970,7 @@ ErrExit:
                         .AddRows(.RowCount, 1)
                         wintRowCount = .RowCount - 1
 
-                        Select Case m_Joken.Tyohyo
+                        Select Case m_Joken.Kind
                             Case ReportKind.Forecast
                                 .Cells(wintRowCount, 0).StyleName = C_STYLENAME_TEXT
                                 .Cells(wintRowCount, 1).StyleName = C_STYLENAME_TEXT
@@ -1118,7 +1118,7 @@ ErrExit:
                     wintKCnt = m_ds.Tables(i).Rows.Count - 2
 
                     '出力帳票の判定
-                    Select Case m_Joken.Tyohyo
+                    Select Case m_Joken.Kind
                         Case ReportKind.Forecast
                             ' The last table is treated as the grand total, so its last three rows
                             ' are frozen at the bottom and coloured as totals.
@@ -1515,7 +1515,7 @@ ErrExit:
             m_Design_StartRow = C_DSN_START_ROW
             m_Design_Rows = C_DSN_ROWS
             ' m_Design_Cols follows the radio buttons, while the sheet below follows
-            ' m_Joken.Tyohyo. They agree because the fetch just before printing set Tyohyo from
+            ' m_Joken.Kind. They agree because the fetch just before printing set Kind from
             ' the same buttons.
             If radMarkYotei.Checked Then
                 m_Design_Cols = C_DSN_COLS_YO
@@ -1524,7 +1524,7 @@ ErrExit:
             End If
             m_Design_PageRow = C_DSN_PAGEROW
 
-            If m_Joken.Tyohyo = ReportKind.Forecast Then
+            If m_Joken.Kind = ReportKind.Forecast Then
                 m_Design_ShtNm = C_XLS_SHEET_NM1
                 If PrintData(PI_ForExcel) < 0 Then
                     Exit Try
@@ -2202,7 +2202,7 @@ ErrExit:
 
     Private Sub radMarkJisseki_CheckedChanged(sender As Object, e As EventArgs) Handles radMarkJisseki.CheckedChanged
         ' The combo is hidden and disabled while the actual report is selected. Its value is still
-        ' passed as m_Joken.Nyu.
+        ' passed as m_Joken.ReceiptType.
         AfterClosingReceiptCombo.Enabled = False
         AfterClosingReceiptCombo.Visible = False
         Label4.Visible = False

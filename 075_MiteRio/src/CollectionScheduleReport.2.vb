@@ -44,8 +44,8 @@ Partial Module CollectionScheduleReport
 
         Dim strSimeZenZan As String
         Dim strNextSiwakeNo As String
-        Dim typKaisyu As CollectionRecord.gtypKaisyu
-        typKaisyu = New CollectionRecord.gtypKaisyu
+        Dim typKaisyu As CLS_M23_Kaisyu.gtypKaisyu
+        typKaisyu = New CLS_M23_Kaisyu.gtypKaisyu
 
         Dim StrNyuGoKeiYmd As String
         Dim StrNyuGoKeiSeqsk As String
@@ -53,7 +53,7 @@ Partial Module CollectionScheduleReport
         Dim StrNyuKyotenCd As String
 
         ' インスタンス生成 ----------------------------------------
-        _collectionRecord = New CollectionRecord(gcnnMain)
+        _collectionRecord = New CLS_M23_Kaisyu(gcnnMain)
 
         Try
             '********************************************************************************
@@ -654,13 +654,13 @@ Partial Module CollectionScheduleReport
                     End If
 
 
-                    If IsNull(dtNYUSIME_YOTEITbl.Rows(k).Item("SEIQ_ZAN")) Then
+                    If IsDBNull(dtNYUSIME_YOTEITbl.Rows(k).Item("SEIQ_ZAN")) Then
                         dtNYUSIME_YOTEITbl.Rows(k).Item("SEIQ_ZAN") = 0
                     End If
-                    If IsNull(dtNYUSIME_YOTEITbl.Rows(k).Item("KIN")) Then
+                    If IsDBNull(dtNYUSIME_YOTEITbl.Rows(k).Item("KIN")) Then
                         dtNYUSIME_YOTEITbl.Rows(k).Item("KIN") = 0
                     End If
-                    If IsNull(dtNYUSIME_YOTEITbl.Rows(k).Item("SIME_YMD")) Then
+                    If IsDBNull(dtNYUSIME_YOTEITbl.Rows(k).Item("SIME_YMD")) Then
                         dtNYUSIME_YOTEITbl.Rows(k).Item("SIME_YMD") = ""
                     End If
 
@@ -828,16 +828,16 @@ Partial Module CollectionScheduleReport
 
             '    空の部分はゼロにする
             For j = 0 To dtNYUSIME_YOTEITbl0.Rows.Count - 1
-                If IsNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("FURIKOMI")) Then
+                If IsDBNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("FURIKOMI")) Then
                     dtNYUSIME_YOTEITbl0.Rows(j).Item("FURIKOMI") = 0
                 End If
-                If IsNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("GENKIN")) Then
+                If IsDBNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("GENKIN")) Then
                     dtNYUSIME_YOTEITbl0.Rows(j).Item("GENKIN") = 0
                 End If
-                If IsNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("TEGATA")) Then
+                If IsDBNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("TEGATA")) Then
                     dtNYUSIME_YOTEITbl0.Rows(j).Item("TEGATA") = 0
                 End If
-                If IsNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("SONOTA")) Then
+                If IsDBNull(dtNYUSIME_YOTEITbl0.Rows(j).Item("SONOTA")) Then
                     dtNYUSIME_YOTEITbl0.Rows(j).Item("SONOTA") = 0
                 End If
             Next

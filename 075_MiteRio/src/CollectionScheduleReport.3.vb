@@ -373,7 +373,7 @@ Partial Module CollectionScheduleReport
                                               ByVal PI_SeqskCd As String,
                                               ByVal PI_SimeYmd As String,
                                               ByVal PI_UriKin As Decimal,
-                                              ByVal PI_KaisyuMstRec As CollectionRecord.gtypKaisyu,
+                                              ByVal PI_KaisyuMstRec As CLS_M23_Kaisyu.gtypKaisyu,
                                               ByVal PI_CanCommit As Boolean,
                                               ByRef dt_KAISYU As DataTable,
                                               ByRef PO_ErrMsg As String,

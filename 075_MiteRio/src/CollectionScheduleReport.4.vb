@@ -55,7 +55,7 @@ Partial Module CollectionScheduleReport
         ds_NYUNASHI = Nothing
 
 
-        _collectionRecord = New CollectionRecord(FK01.gcnnMain)
+        _collectionRecord = New CLS_M23_Kaisyu(FK01.gcnnMain)
 
         Try
             ' The SubMake functions report failure by leaving text in PO_ErrMsg, so it must start
@@ -1134,4 +1134,10 @@ EndProc:
         Return CStr(value).Replace("'", "''")
     End Function
 
+    '--------------------------------------------------------------------------------
+    '数値文字列を小数PI_Keta桁に四捨五入した文字列にする(数値でなければ"0")
+    Private Function ToEffectiveDigit_Zero(ByVal PI_Value As String, ByVal PI_Keta As Integer) As String
+        If Not IsNumeric(PI_Value) Then Return "0"
+        Return CStr(COM07_RoundDecimal(CDec(PI_Value), PI_Keta, Com07_RoundKbn.UpDown, False))
+    End Function
 End Module

@@ -4,15 +4,6 @@ Imports System.Text
 
 Partial Module CollectionScheduleReport
     '-------------------------------------------------------------------------------
-    '   SQL文字列リテラル用エスケープ
-    '-------------------------------------------------------------------------------
-    Private Function SqlText(ByVal PI_Value As String) As String
-        ' Nothing becomes an empty literal '' instead of failing in the concatenation.
-        If PI_Value Is Nothing Then Return ""
-        ' Doubling a single quote keeps the value inside its SQL literal, so a'b becomes a''b.
-        Return PI_Value.Replace("'", "''")
-    End Function
-    '-------------------------------------------------------------------------------
     '   収入予定明細SQL作成
     '-------------------------------------------------------------------------------
     Public Function SubMakeSqlJ0(ByRef PO_ErrMsg As String) As String

@@ -6,7 +6,7 @@ Partial Module CollectionScheduleReport
     Public NYUSIME_Sql As String
     Public NYUSIMEGO_Sql As String
 
-    Private _collectionRecord As CollectionRecord
+    Private _collectionRecord As CLS_M23_Kaisyu
     Private m_Result() As typResult
     Public m_JokenSql As New System.Text.StringBuilder()
     Public m_JokenSqlJI As New System.Text.StringBuilder()

@@ -1623,10 +1623,11 @@ Public Class FRM_LU11_001
             End If
 
             '請求先印字設定
-            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai", wstrIniVal) = 0 Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai", wstrIniVal) = 0 And wstrIniVal <> "" Then
 
-                ' CInt on an empty or non-numeric value throws, and ReadIni catches and reports
-                ' it. Any number other than the four listed falls back to None.
+                ' A missing key keeps the value set by m_Joken.Initialize. CInt on a non-numeric
+                ' value throws, and ReadIni catches and reports it. Any number other than the four
+                ' listed falls back to None.
                 Select Case CType(CInt(wstrIniVal), FK26.enmFk26Jogai)
                     Case FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero
                         MDL_LU11_Main.m_Joken.Jogai = FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero

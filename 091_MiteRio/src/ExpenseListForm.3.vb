@@ -239,7 +239,7 @@ Partial Public Class ExpenseListForm
             '----------------------------------------------------------------------------
             '   条件設定
             '----------------------------------------------------------------------------
-            m_Joken.Tyohyo = CType(PrintTypeCombo.SelectedIndex, ExpenseListModule.ReportSortKind)
+            m_Joken.SortKind = CType(PrintTypeCombo.SelectedIndex, ExpenseListModule.ReportSortKind)
             m_Joken.KikanFr = Trim(Me.txtKikanFr.Text)
             m_Joken.KikanTo = Trim(Me.txtKikanTo.Text)
 
@@ -313,7 +313,7 @@ Partial Public Class ExpenseListForm
             Dim dt As DataTable = _dataSet.Tables(0)
             'ワークテーブルの総レコード数をプログレスバーの最大値と等しくします
             m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
-            SalesSpread.Sheets(0).Columns(EnmSpdCol.KIKAKU).Label = FK01.gstrKIKAKU_TITLE
+            SalesSpread.Sheets(0).Columns(enmCol.Kikaku).Label = FK01.gstrKIKAKU_TITLE
 
             '-----------------------------------------------------
             '各表の設定を行う
@@ -324,7 +324,7 @@ Partial Public Class ExpenseListForm
                 ' The sort kind comes from the combo index and picks the sheet by index, so combo
                 ' order, ReportSortKind values and sheet order must line up. Only that sheet stays
                 ' visible and becomes ActiveSheet, which all code below writes to.
-                If i = m_Joken.Tyohyo Then
+                If i = m_Joken.SortKind Then
                     SalesSpread.Sheets(i).Visible = True
                     SalesSpread.ActiveSheetIndex = i
                 Else
@@ -340,8 +340,8 @@ Partial Public Class ExpenseListForm
             Dim colTokRm As Integer
 
             ' Columns 1 to 4 hold the sort keys in sort order. The remaining columns use the same
-            ' EnmSpdCol positions on every sheet.
-            Select Case m_Joken.Tyohyo
+            ' enmCol positions on every sheet.
+            Select Case m_Joken.SortKind
 
                 Case ExpenseListModule.ReportSortKind.DenNo
                     colDtlNo = 1
@@ -368,28 +368,28 @@ Partial Public Class ExpenseListForm
                 ' Resetting RowCount to 0 before sizing clears cells left by the previous search.
                 .RowCount = 0
                 .RowCount = dt.Rows.Count
-                .Columns(EnmSpdCol.KIKAKU).Label = FK01.gstrKIKAKU_TITLE
+                .Columns(enmCol.Kikaku).Label = FK01.gstrKIKAKU_TITLE
 
                 ' Every column gets the text style first, and the listed columns override it
                 ' afterwards. Reversing the order would wipe the specific styles.
                 .Columns(0, .Columns.Count() - 1).StyleName = C_STYLENAME_TEXT
                 .Columns(colDtlNo).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Columns(EnmSpdCol.LOT_NO).StyleName = C_STYLENAME_TEXT_CENTER
+                .Columns(enmCol.LotNo).StyleName = C_STYLENAME_TEXT_CENTER
                 ' Column C_DSN_COLS (18) shows G_TANKA_FL, the flag that chose the unit price
                 ' divisor.
                 .Columns(C_DSN_COLS).StyleName = C_STYLENAME_TEXT_CENTER
 
-                .Columns(EnmSpdCol.SUR).StyleName = C_STYLENAME_SUR
-                .Columns(EnmSpdCol.JUR).StyleName = C_STYLENAME_JUR
-                .Columns(EnmSpdCol.TANKA).StyleName = C_STYLENAME_TANKA
+                .Columns(enmCol.Sur).StyleName = C_STYLENAME_SUR
+                .Columns(enmCol.Jur).StyleName = C_STYLENAME_JUR
+                .Columns(enmCol.Gentanka).StyleName = C_STYLENAME_TANKA
 
-                .Columns(EnmSpdCol.GENKA).StyleName = C_STYLENAME_CURRENCY
-                .Columns(EnmSpdCol.SYOKEIHI).StyleName = C_STYLENAME_CURRENCY
-                .Columns(EnmSpdCol.SONOTA).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.GenZeioffMoto).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.Syokeihi).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.Sonota).StyleName = C_STYLENAME_CURRENCY
 
-                .Columns(EnmSpdCol.SBAISU_GENZEIOFF).StyleName = C_STYLENAME_CURRENCY
-                .Columns(EnmSpdCol.SBAISU_ZEIOFF).StyleName = C_STYLENAME_CURRENCY
-                .Columns(EnmSpdCol.SBAISU_ARARI_KIN).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.GenZeioff).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.Zeioff).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.ArariKin).StyleName = C_STYLENAME_CURRENCY
 
                 Dim row1 As Integer = 0
                 For i As Integer = 0 To dt.Rows.Count - 1
@@ -411,21 +411,21 @@ Partial Public Class ExpenseListForm
                         .Cells(row1, colDtlNo).Text = CStr(dr.Item("DEN_NO"))
                         .Cells(row1, colTokCd).Text = CStr(dr.Item("TOKSK_CD")).Trim
                         .Cells(row1, colTokRm).Text = CStr(dr.Item("TOKSK_RM")).Trim
-                        .Cells(row1, EnmSpdCol.HIN_CD).Text = CStr(dr.Item("HIN_CD")).Trim
-                        .Cells(row1, EnmSpdCol.HIN_NM1).Text = CStr(dr.Item("HIN_NM1")).Trim
-                        .Cells(row1, EnmSpdCol.KIKAKU).Text = CStr(dr.Item("KIKAKU")).Trim
-                        .Cells(row1, EnmSpdCol.LOT_NO).Text = CStr(dr.Item("LOT_NO")).Trim
+                        .Cells(row1, enmCol.HinCd).Text = CStr(dr.Item("HIN_CD")).Trim
+                        .Cells(row1, enmCol.HinNm).Text = CStr(dr.Item("HIN_NM1")).Trim
+                        .Cells(row1, enmCol.Kikaku).Text = CStr(dr.Item("KIKAKU")).Trim
+                        .Cells(row1, enmCol.LotNo).Text = CStr(dr.Item("LOT_NO")).Trim
 
-                        .Cells(row1, EnmSpdCol.GENKA).Value = CDec(dr.Item("GEN_ZEIOFF_MOTO"))
-                        .Cells(row1, EnmSpdCol.SYOKEIHI).Value = CDec(dr.Item("SYOKEIHI"))
-                        .Cells(row1, EnmSpdCol.SONOTA).Value = CDec(dr.Item("SONOTA"))
+                        .Cells(row1, enmCol.GenZeioffMoto).Value = CDec(dr.Item("GEN_ZEIOFF_MOTO"))
+                        .Cells(row1, enmCol.Syokeihi).Value = CDec(dr.Item("SYOKEIHI"))
+                        .Cells(row1, enmCol.Sonota).Value = CDec(dr.Item("SONOTA"))
 
-                        .Cells(row1, EnmSpdCol.SBAISU_GENZEIOFF).Value = CDec(dr.Item("GEN_ZEIOFF"))
-                        .Cells(row1, EnmSpdCol.SBAISU_ZEIOFF).Value = CDec(dr.Item("ZEIOFF"))
-                        .Cells(row1, EnmSpdCol.SBAISU_ARARI_KIN).Value = CDec(dr.Item("ARARI_KIN"))
+                        .Cells(row1, enmCol.GenZeioff).Value = CDec(dr.Item("GEN_ZEIOFF"))
+                        .Cells(row1, enmCol.Zeioff).Value = CDec(dr.Item("ZEIOFF"))
+                        .Cells(row1, enmCol.ArariKin).Value = CDec(dr.Item("ARARI_KIN"))
 
-                        .Cells(row1, EnmSpdCol.SUR).Value = CDec(dr.Item("SUR"))
-                        .Cells(row1, EnmSpdCol.JUR).Value = CDec(dr.Item("JUR"))
+                        .Cells(row1, enmCol.Sur).Value = CDec(dr.Item("SUR"))
+                        .Cells(row1, enmCol.Jur).Value = CDec(dr.Item("JUR"))
 
                         Dim cTanka As Decimal = 0
                         If CStr(dr.Item("G_TANKA_FL")) = "K" AndAlso CDec(dr.Item("JUR")) <> 0 Then
@@ -439,20 +439,20 @@ Partial Public Class ExpenseListForm
                             cTanka = CDec(COM07_RoundDecimal(CDec(dr.Item("GEN_ZEIOFF")) / CDec(dr.Item("SUR")), gKetaTANKA_SYOSU_DISP, Com07_RoundKbn.UpDown, False))
                         End If
 
-                        .Cells(row1, EnmSpdCol.TANKA).Value = cTanka
+                        .Cells(row1, enmCol.Gentanka).Value = cTanka
                         .Cells(row1, C_DSN_COLS).Value = CStr(dr.Item("G_TANKA_FL"))
 
                     Else
                         '明細のグループ集計行
-                        .Cells(row1, EnmSpdCol.HIN_NM1).Text = CStr(dr.Item("HIN_NM1"))
+                        .Cells(row1, enmCol.HinNm).Text = CStr(dr.Item("HIN_NM1"))
 
-                        .Cells(row1, EnmSpdCol.GENKA).Value = CDec(dr.Item("GEN_ZEIOFF_MOTO"))
-                        .Cells(row1, EnmSpdCol.SYOKEIHI).Value = CDec(dr.Item("SYOKEIHI"))
-                        .Cells(row1, EnmSpdCol.SONOTA).Value = CDec(dr.Item("SONOTA"))
+                        .Cells(row1, enmCol.GenZeioffMoto).Value = CDec(dr.Item("GEN_ZEIOFF_MOTO"))
+                        .Cells(row1, enmCol.Syokeihi).Value = CDec(dr.Item("SYOKEIHI"))
+                        .Cells(row1, enmCol.Sonota).Value = CDec(dr.Item("SONOTA"))
 
-                        .Cells(row1, EnmSpdCol.SBAISU_GENZEIOFF).Value = CDec(dr.Item("GEN_ZEIOFF"))
-                        .Cells(row1, EnmSpdCol.SBAISU_ZEIOFF).Value = CDec(dr.Item("ZEIOFF"))
-                        .Cells(row1, EnmSpdCol.SBAISU_ARARI_KIN).Value = CDec(dr.Item("ARARI_KIN"))
+                        .Cells(row1, enmCol.GenZeioff).Value = CDec(dr.Item("GEN_ZEIOFF"))
+                        .Cells(row1, enmCol.Zeioff).Value = CDec(dr.Item("ZEIOFF"))
+                        .Cells(row1, enmCol.ArariKin).Value = CDec(dr.Item("ARARI_KIN"))
 
                     End If
 
@@ -589,7 +589,7 @@ Partial Public Class ExpenseListForm
                 Exit Try
             End If
 
-            Dim dispNo As String = Trim(SalesSpread.ActiveSheet.Cells(e.Row, EnmSpdCol.DATA_NO).Text)
+            Dim dispNo As String = Trim(SalesSpread.ActiveSheet.Cells(e.Row, enmCol.DataNo).Text)
             ' Rows without DATA_NO, such as group subtotal rows, open nothing.
             If dispNo = "" Then
                 Exit Try

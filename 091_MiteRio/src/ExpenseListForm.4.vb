@@ -324,7 +324,7 @@ EXIT_PROC:
 
             ' The sheet is chosen by sort kind. Any other kind uses the default sheet, so each
             ' sheet name must exist in the template.
-            Select Case m_Joken.Tyohyo
+            Select Case m_Joken.SortKind
                 Case ExpenseListModule.ReportSortKind.DenNo
                     m_Design_ShtNm = C_XLS_SHEET_NM_DEN_NO
                 Case ExpenseListModule.ReportSortKind.TokskCd

@@ -68,7 +68,6 @@ Partial Public Class ExpenseListForm
 
     '売上入力起動時用
     Private Const C_URIINP_PGID As String = "D11"
-    Private Const C_URIINP_EXENAME As String = "FkHb_D11.exe"
 
     Private Const C_XLS_SHEET_NM As String = "輸出経費リスト"
     ''' <summary>

@@ -14,7 +14,7 @@ Partial Public Class SalesReferenceForm
     ''' <summary>
     ''' Both lists start empty rather than Nothing, so code can read them before any data is loaded.
     ''' </summary>
-    Private _currencyList As List(Of MDL_FK25.CurrencyInfo) = New List(Of MDL_FK25.CurrencyInfo)
+    Private _currencyList As List(Of MDL_FK25.gtypFK25Tuka) = New List(Of MDL_FK25.gtypFK25Tuka)
     Private m_Rireki As List(Of HistoryEntry) = New List(Of HistoryEntry) '売上参照画面 過去の出荷情報
 
     '過去の出荷情報のフォームピッタリ取得

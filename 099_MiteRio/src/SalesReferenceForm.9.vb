@@ -114,7 +114,7 @@ Partial Public Class SalesReferenceForm
             ' For an unknown currency code the index is negative, so both foreign-currency columns
             ' show 0 decimal places.
             If nTukaIdx >= 0 Then
-                Dim WorkTuka As MDL_FK25.CurrencyInfo
+                Dim WorkTuka As MDL_FK25.gtypFK25Tuka
                 WorkTuka = _currencyList(nTukaIdx)
                 nTankaKeta = WorkTuka.TANKA_KETA
                 nKinKeta = WorkTuka.KIN_KETA

@@ -25,7 +25,7 @@ Module MDL_C15_Main
 
     Public m_unyoData As System.Data.DataSet
 
-    Public _taxCalculator As TaxCalculator
+    Public _taxCalculator As CLS_M01_Kazei
 
     Public m_kengenUpd As Boolean
 

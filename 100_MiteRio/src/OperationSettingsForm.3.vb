@@ -79,7 +79,7 @@ Partial Public Class OperationSettingsForm
             ' empty here, so Finally shows nothing more and DialogResult is left unchanged.
             If SetSpdDefineSpdHyoji() <> 0 Then Exit Sub
 
-            _taxCalculator = New TaxCalculator(gcnnMain)
+            _taxCalculator = New CLS_M01_Kazei(gcnnMain)
 
             Call MakeSentakuList()
 
@@ -247,7 +247,7 @@ Partial Public Class OperationSettingsForm
                 .SelectionUnit = Model.SelectionUnit.Row
             End With
 
-            spdMain.ActiveSheet.OperationMode = Model.OperationMode.Normal
+            spdMain.ActiveSheet.OperationMode = FarPoint.Win.Spread.OperationMode.Normal
 
             intRtn = SpdComm.AddNamedStyle_Text(spdMain, C_STYLENAME_TEXT, strErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center)
             ' The helper fills strErrMsg on failure, so Finally shows it and C_ERROR is returned.
@@ -349,7 +349,7 @@ Partial Public Class OperationSettingsForm
                 .SelectionUnit = Model.SelectionUnit.Row
             End With
 
-            _displaySpread.ActiveSheet.OperationMode = Model.OperationMode.Normal
+            _displaySpread.ActiveSheet.OperationMode = FarPoint.Win.Spread.OperationMode.Normal
 
             intRtn = SpdComm.AddNamedStyle_Text(_displaySpread, C_STYLENAME_TEXT, strErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center)
             If intRtn <> 0 Then Exit Function

@@ -158,28 +158,28 @@ Partial Public Class OperationSettingsForm
             Select Case strDnkCd
                 '手数料課金(自行宛て)
                 Case "61W"
-                    chkNykFuriDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
-                    chkNykFuriDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
+                    chkNykFuriDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn)
+                    chkNykFuriDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn, "1", "0")
                     txtNykFuriDenku_Rm_1.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykFuriDenku_Rm_1.Tag = arrDenkuList(i).DENKU_RM.Trim
                     '手数料課金(自行宛て)(家賃)
                 Case "61X"
-                    chkNykFuriDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
-                    chkNykFuriDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
+                    chkNykFuriDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn)
+                    chkNykFuriDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn, "1", "0")
                     txtNykFuriDenku_Rm_2.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykFuriDenku_Rm_2.Tag = arrDenkuList(i).DENKU_RM.Trim
                     'NI為替差損/NI為替差益
                 Case "61Y"
 
-                    chkNykNebiDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
-                    chkNykNebiDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
+                    chkNykNebiDenku_Siyo_1.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn)
+                    chkNykNebiDenku_Siyo_1.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn, "1", "0")
                     txtNykNebiDenku_Rm_1.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykNebiDenku_Rm_1.Tag = arrDenkuList(i).DENKU_RM.Trim
                     'NI為替差損/NI為替差益(家賃)
                 Case "61Z"
 
-                    chkNykNebiDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On)
-                    chkNykNebiDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.On, "1", "0")
+                    chkNykNebiDenku_Siyo_2.Checked = (arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn)
+                    chkNykNebiDenku_Siyo_2.Tag = If(arrDenkuList(i).SIYO_KBN = FKDef.genmSiyoKbn.SiyoOn, "1", "0")
                     txtNykNebiDenku_Rm_2.Text = arrDenkuList(i).DENKU_RM.Trim
                     txtNykNebiDenku_Rm_2.Tag = arrDenkuList(i).DENKU_RM.Trim
                 Case Else

@@ -396,28 +396,28 @@ Partial Public Class OperationSettingsForm
         '税算出法
         list = MDL_C15_Main.m_listZeiSansyutu
         list.Clear()
-        itm.value = NS09_ZeiSansyutu.enm_NS09_ZeiSansyutu.ZIGENZEI
+        itm.value = FKDef.genmZeiSansyutu.Denpyo
         itm.nm = "一括税"
         list.Add(itm)
-        itm.value = NS09_ZeiSansyutu.enm_NS09_ZeiSansyutu.TYOSEIZEI
+        itm.value = FKDef.genmZeiSansyutu.Gyou
         itm.nm = "調整税"
         list.Add(itm)
         '税計算方法
         list = MDL_C15_Main.m_listZeiKeisan
         list.Clear()
-        itm.value = NS10_ZeiKeisan.enm_NS10_ZeiKeisan.SEIKYUTIME_SOTO
+        itm.value = FKDef.genmZeiKeisan.Ikkatu
         itm.nm = "請求(支払)時外税"
         list.Add(itm)
-        itm.value = NS10_ZeiKeisan.enm_NS10_ZeiKeisan.DENPYO_SOTO
+        itm.value = FKDef.genmZeiKeisan.DenpyoSoto
         itm.nm = "伝票毎外税"
         list.Add(itm)
-        itm.value = NS10_ZeiKeisan.enm_NS10_ZeiKeisan.DENPYO_UTI
+        itm.value = FKDef.genmZeiKeisan.DenpyoUti
         itm.nm = "伝票毎内税"
         list.Add(itm)
-        itm.value = NS10_ZeiKeisan.enm_NS10_ZeiKeisan.DENPYOMEISAI_SOTO
+        itm.value = FKDef.genmZeiKeisan.DenMeisaiSoto
         itm.nm = "伝票明細毎外税"
         list.Add(itm)
-        itm.value = NS10_ZeiKeisan.enm_NS10_ZeiKeisan.ZEI_NASI
+        itm.value = FKDef.genmZeiKeisan.Nasi
         itm.nm = "税計算なし"
         list.Add(itm)
 
@@ -426,7 +426,7 @@ Partial Public Class OperationSettingsForm
         MDL_C15_Main.m_listHikazeiUriCd.Clear()
         MDL_C15_Main.m_listKazeiSirCd.Clear()
         MDL_C15_Main.m_listHikazeiSirCd.Clear()
-        Dim lstKazei As New List(Of Com07.gtypKazeiHd)
+        Dim lstKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
         MDL_C15_Main._taxCalculator.GetMstLst(lstKazei, False, errMsg, True)
         For i As Integer = 0 To lstKazei.Count - 1
             ' Each sales row goes into both the taxable and the non-taxable sales lists, and each
@@ -466,19 +466,19 @@ Partial Public Class OperationSettingsForm
         ' 特販単価区分
         list = MDL_C15_Main.m_listTokhinTankaKbn
         list.Clear()
-        itm.value = NS08_TokhinTnkKbn.enm_NS08_TokhinTnk.NONE
+        itm.value = FKDef.genmTokhinTankaKbn.NoUse
         itm.nm = "使用しない"
         list.Add(itm)
-        itm.value = NS08_TokhinTnkKbn.enm_NS08_TokhinTnk.TOKUI
+        itm.value = FKDef.genmTokhinTankaKbn.TokHin
         itm.nm = "得意先別商品単価を使用する"
         list.Add(itm)
         ' 商品単価区分
         list = MDL_C15_Main.m_listSirhinTankaKbn
         list.Clear()
-        itm.value = NS06_HinTnkKbn.enm_NS06_HinTnk.NONE
+        itm.value = FKDef.genmSirhinTankaKbn.NoUse
         itm.nm = "使用しない"
         list.Add(itm)
-        itm.value = NS06_HinTnkKbn.enm_NS06_HinTnk.SIRE
+        itm.value = FKDef.genmSirhinTankaKbn.SirHin
         itm.nm = "仕入先別商品単価を使用する"
         list.Add(itm)
         ' 棚卸集計数区分
@@ -496,13 +496,13 @@ Partial Public Class OperationSettingsForm
         ' 棚卸金額方法
         list = MDL_C15_Main.m_listTanaHou
         list.Clear()
-        itm.value = NS04_ZikKnsk.enm_NS04_ZikKnsk.HYOJUN
+        itm.value = FKDef.genmTanaHou.StandardCost
         itm.nm = "標準原価"
         list.Add(itm)
-        itm.value = NS04_ZikKnsk.enm_NS04_ZikKnsk.SAISIRE
+        itm.value = FKDef.genmTanaHou.LastSir
         itm.nm = "最終仕入"
         list.Add(itm)
-        itm.value = NS04_ZikKnsk.enm_NS04_ZikKnsk.SOKO_KNSK_INU
+        itm.value = FKDef.genmTanaHou.SoukoMovingAvg
         itm.nm = "倉庫別移動平均"
         list.Add(itm)
         itm.value = 3
@@ -520,13 +520,13 @@ Partial Public Class OperationSettingsForm
         ' 原価計算方法
         list = MDL_C15_Main.m_listGenkaHou
         list.Clear()
-        itm.value = NS04_ZikKnsk.enm_NS04_ZikKnsk.HYOJUN
+        itm.value = FKDef.genmGenkaHou.StandardCost
         itm.nm = "標準原価"
         list.Add(itm)
-        itm.value = NS04_ZikKnsk.enm_NS04_ZikKnsk.SAISIRE
+        itm.value = FKDef.genmGenkaHou.LastSir
         itm.nm = "最終仕入"
         list.Add(itm)
-        itm.value = NS04_ZikKnsk.enm_NS04_ZikKnsk.SOKO_KNSK_INU
+        itm.value = FKDef.genmGenkaHou.SoukoMovingAvg
         itm.nm = "倉庫別移動平均"
         list.Add(itm)
         ' 在庫計上基準
@@ -643,40 +643,40 @@ Partial Public Class OperationSettingsForm
         'チェック区分
         list = MDL_C15_Main.m_listCheck3Type
         list.Clear()
-        itm.value = MasterDefinitions.Check3.Check3_KhnNasi
+        itm.value = FKDef.genmCheck3Type.Nasi
         itm.nm = "しない"
         list.Add(itm)
-        itm.value = MasterDefinitions.Check3.Check3_KhnArari
+        itm.value = FKDef.genmCheck3Type.Warning
         itm.nm = "警告"
         list.Add(itm)
-        itm.value = MasterDefinitions.Check3.Check3_KhnNgArari
+        itm.value = FKDef.genmCheck3Type.Err
         itm.nm = "エラー"
         list.Add(itm)
 
         'ファイルフォーマット
         list = MDL_C15_Main.m_listFbNyukinFormat
         list.Clear()
-        itm.value = MasterDefinitions.FBNyukinFormat.NormalFormat
+        itm.value = FKDef.genmFbNyukinFormat.nyusyu
         itm.nm = "入出金明細"
         list.Add(itm)
-        itm.value = MasterDefinitions.FBNyukinFormat.JoukenFurikomiNinsinin
+        itm.value = FKDef.genmFbNyukinFormat.nyufuri
         itm.nm = "振込入金明細"
         list.Add(itm)
         list = MDL_C15_Main.m_listFbNyukinSearch
         list.Clear()
-        itm.value = MasterDefinitions.FBNyukinSearch.JoukenFurikomiNinsinin
+        itm.value = FKDef.genmFbNyukinSearch.irainin
         itm.nm = "振込依頼人名"
         list.Add(itm)
-        itm.value = MasterDefinitions.FBNyukinSearch.KouzaZyouhou
+        itm.value = FKDef.genmFbNyukinSearch.koza
         itm.nm = "口座情報"
         list.Add(itm)
         ' メールサーバーセキュリティ
         list = MDL_C15_Main.m_listMailSecurity
         list.Clear()
-        itm.value = MasterDefinitions.TRUE_FALSE.FALSE_0
+        itm.value = FKDef.genmMailSecurity.StartTLS
         itm.nm = "STARTTLS"
         list.Add(itm)
-        itm.value = MasterDefinitions.TRUE_FALSE.TRUE_1
+        itm.value = FKDef.genmMailSecurity.SSL
         itm.nm = "SSL/TLS"
         list.Add(itm)
 

@@ -37,11 +37,11 @@ Public Class CLS_M41_SirskBnr
     ' 機能      : 仕入先分類マスタからデータ取得
     ' 作成      : 2021/07/27
     '-----------------------------------------------------------------------------------------------------------------
-    Public Function GetSirskBnr(ByVal PI_Kbn As String, ByRef PO_DataList As List(Of MasterDefinitions.ProductClassRecord), ByRef PO_ErrMsg As String) As Integer
+    Public Function GetSirskBnr(ByVal PI_Kbn As String, ByRef PO_DataList As List(Of MstDef.gtypBnr), ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
         Dim com01ret As Com01Def.Com01Err
         Dim DataSet As DataSet = Nothing
-        Dim stTypBnr As New MasterDefinitions.ProductClassRecord
+        Dim stTypBnr As New MstDef.gtypBnr
 
         'リターン値の初期化
         GetSirskBnr = -255
@@ -130,7 +130,7 @@ Public Class CLS_M41_SirskBnr
     ' 機能      : データの構造体をセットする関数
     ' 作成      : 2021/07/27
     '-----------------------------------------------------------------------------------------------------------------
-    Private Sub SetToStruct(ByRef PI_DataRow As DataRow, ByRef PO_Struct As MasterDefinitions.ProductClassRecord)
+    Private Sub SetToStruct(ByRef PI_DataRow As DataRow, ByRef PO_Struct As MstDef.gtypBnr)
 
         PO_Struct.Initialize()
 
@@ -276,7 +276,7 @@ Public Class CLS_M41_SirskBnr
     ' 作成      : 2021/07/27
     '-----------------------------------------------------------------------------------------------------------------
     Public Function GetOneSirskBnr(ByVal PI_Kbn As String, ByVal PI_Cd As String,
-                                   ByRef PO_Data As MasterDefinitions.ProductClassRecord, ByRef PO_ErrMsg As String) As Integer
+                                   ByRef PO_Data As MstDef.gtypBnr, ByRef PO_ErrMsg As String) As Integer
         Dim SqlStr As String
         Dim com01ret As Com01Def.Com01Err
         Dim DataSet As DataSet = Nothing
@@ -352,7 +352,7 @@ Public Class CLS_M41_SirskBnr
     ' 
     ' 作成      : 2021/07/27
     '-----------------------------------------------------------------------------------------------------------------
-    Public Function FncInsert(ByRef PI_AddStruct As MasterDefinitions.ProductClassRecord, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Public Function FncInsert(ByRef PI_AddStruct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim bolTran As Boolean = False          '更新に使用するトランザクション管理フラグ
         Dim strSqlStr As String
@@ -478,7 +478,7 @@ Public Class CLS_M41_SirskBnr
     ' 
     ' 作成      : 2021/07/27
     '-----------------------------------------------------------------------------------------------------------------
-    Public Function FncUpdate(ByRef PI_UpdStruct As MasterDefinitions.ProductClassRecord, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
+    Public Function FncUpdate(ByRef PI_UpdStruct As MstDef.gtypBnr, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
         Dim bolTran As Boolean = False          '更新に使用するトランザクション管理フラグ
         Dim strSqlStr As String

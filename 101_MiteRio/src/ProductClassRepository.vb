@@ -52,14 +52,14 @@ Public Class ProductClassRepository
     '/Return         :  0:OK   15:データ無し   <0:Fail
     '/*
     Public Function GetHinBnr(ByVal PI_Kbn As String, _
-                               ByRef PO_DataList As List(Of MasterDefinitions.ProductClassRecord), _
+                               ByRef PO_DataList As List(Of MstDef.gtypBnr), _
                                ByRef PO_ErrMsg As String) As Integer
 
         Dim Ret As Com01Def.Com01Err
         Dim strSQL As String
         Dim ds As DataSet = Nothing
         Dim row As DataRow
-        Dim TmpStru As MasterDefinitions.ProductClassRecord
+        Dim TmpStru As MstDef.gtypBnr
 
         TmpStru = Nothing
         ' -255 stays as the result for every failure path that does not set its own code.
@@ -148,7 +148,7 @@ Public Class ProductClassRepository
     '/Description    : 引数のデータ行領域の内容を引数の構造体に設定する。
     '/*
     Private Sub SetToStruct(ByRef PI_DataRow As DataRow, _
-                            ByRef PO_Struct As MasterDefinitions.ProductClassRecord)
+                            ByRef PO_Struct As MstDef.gtypBnr)
 
         ' Initialize runs first so that fields not read from the row do not keep values from an
         ' earlier record.
@@ -305,7 +305,7 @@ Public Class ProductClassRepository
     '/*
     Public Function GetOneHinBnr(ByVal PI_Kbn As String, _
                                   ByVal PI_Cd As String, _
-                                  ByRef PO_Data As MasterDefinitions.ProductClassRecord, _
+                                  ByRef PO_Data As MstDef.gtypBnr, _
                                   ByRef PO_ErrMsg As String) As Integer
 
         Dim Ret As Com01Def.Com01Err
@@ -385,7 +385,7 @@ Public Class ProductClassRepository
     '/               : PO_ErrMsg      エラー内容
     '/Description    : 商品分類マスタに新規データを作成する
     '/*
-    Public Function FncInsert(ByRef PI_AddStruct As MasterDefinitions.ProductClassRecord, _
+    Public Function FncInsert(ByRef PI_AddStruct As MstDef.gtypBnr, _
                                     ByRef PI_CanCommit As Boolean, _
                                     ByRef PO_ErrMsg As String) As Integer
 
@@ -507,7 +507,7 @@ Public Class ProductClassRepository
     '/
     '/Return         : 0:OK   負の値:エラー
     '/*
-    Public Function FncUpdate(ByRef PI_UpdStruct As MasterDefinitions.ProductClassRecord, _
+    Public Function FncUpdate(ByRef PI_UpdStruct As MstDef.gtypBnr, _
                               ByRef PI_CanCommit As Boolean, _
                               ByRef PO_ErrMsg As String) As Integer
 

@@ -489,7 +489,7 @@ Partial Public Class CLS_D11_Uri
                 StrSql.Length = 0
                 ' This reset touches only SYUKKA_FL. CNTER, MNT_YMD and INPMAN are left unchanged
                 ' here, unlike in Update_D07_JYU_BD.
-                StrSql.AppendLine("UPDATE D07_JYU_BD SET SYUKKA_FL =" & FKDef.genmSyukkaFl.No & " ")
+                StrSql.AppendLine("UPDATE D07_JYU_BD SET SYUKKA_FL =" & FKDef.genmSyukkaFl.Mi & " ")
                 StrSql.AppendLine("WHERE ")
                 StrSql.AppendLine("JDATA_NO =" & CInt(tmp(0)) & " AND  ")
                 If CInt(tmp(1)) <> 0 Then
@@ -535,9 +535,9 @@ Partial Public Class CLS_D11_Uri
                 ' Remaining quantity is ordered SUR minus shipped URI_SUR, and the WHEN branches
                 ' are tried in order. Example: SUR 10 and shipped 4 leave 6, giving YesS; shipped
                 ' 10 or 12 leaves 0 or -2, giving YesAll.
-                StrSql.AppendLine("WHEN (D07.SUR - JSR.URI_SUR) > 0  THEN " & FKDef.genmSyukkaFl.YesS & " ")
-                StrSql.AppendLine("WHEN (D07.SUR - JSR.URI_SUR) <= 0  THEN " & FKDef.genmSyukkaFl.YesAll & " ")
-                StrSql.AppendLine("WHEN (D07.SUR - JSR.URI_SUR) = D07.SUR  THEN " & FKDef.genmSyukkaFl.No & " ")
+                StrSql.AppendLine("WHEN (D07.SUR - JSR.URI_SUR) > 0  THEN " & FKDef.genmSyukkaFl.Itibu & " ")
+                StrSql.AppendLine("WHEN (D07.SUR - JSR.URI_SUR) <= 0  THEN " & FKDef.genmSyukkaFl.All & " ")
+                StrSql.AppendLine("WHEN (D07.SUR - JSR.URI_SUR) = D07.SUR  THEN " & FKDef.genmSyukkaFl.Mi & " ")
                 StrSql.AppendLine("END AS SYUKKA_FL ")
                 StrSql.AppendLine("FROM ( ")
                 StrSql.AppendLine("SELECT  ")
@@ -611,7 +611,7 @@ Partial Public Class CLS_D11_Uri
             strSql = strSql & "UPDATE D07_JYU_BD SET "
             ' Any shipment row for the order gives YesAll and none gives No. Partial shipment is
             ' not distinguished for these lines.
-            strSql = strSql & " SYUKKA_FL = (CASE WHEN EXISTS (SELECT JDATA_NO FROM D08_JYU_SYUKKA WHERE JDATA_NO = " & PI_JDataNo & ") THEN " & FKDef.genmSyukkaFl.YesAll & " ELSE " & FKDef.genmSyukkaFl.No & " END), "
+            strSql = strSql & " SYUKKA_FL = (CASE WHEN EXISTS (SELECT JDATA_NO FROM D08_JYU_SYUKKA WHERE JDATA_NO = " & PI_JDataNo & ") THEN " & FKDef.genmSyukkaFl.All & " ELSE " & FKDef.genmSyukkaFl.Mi & " END), "
             strSql = strSql & " MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', "
             strSql = strSql & " CHG_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', "
             strSql = strSql & " INPMAN = '" & gstrInpMan & "', "

@@ -358,7 +358,7 @@ Partial Public Class CLS_D31_Sir
                     ' Enum members are written into the CASE as their numeric values. A TENSO_FL
                     ' equal to Renzumi is logged as TempFix, and every other value is copied
                     ' unchanged.
-                    P_Sr.AppendLine("   WHEN " & FKDef.genmTempRenKbn.Renzumi & " THEN " & FKDef.genmTempRenKbn.TempFix & " ")
+                    P_Sr.AppendLine("   WHEN " & FKDef.genmTensoFl.Sumi & " THEN " & FKDef.genmTensoFl.Henko & " ")
                     P_Sr.AppendLine("   ELSE SH.TENSO_FL ")
                     P_Sr.AppendLine("  END) AS TENSO_FL, ")
                 Else

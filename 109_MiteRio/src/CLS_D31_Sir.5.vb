@@ -211,7 +211,7 @@ Partial Public Class CLS_D31_Sir
                     Case enmKouSiji.Add
                         '空のロットでなくて、DBに登録されていないロットの時＝新規のロット
                         If wBd.LOT_NO.Trim <> "" AndAlso wBd.LOT_RENBAN = 0 Then
-                            Ret = FK01_GetSaiban_Oya(True, "B", genmSaibanHou.eMax, wBd.LOT_RENBAN, PO_ErrMsg, 0, 0)
+                            Ret = FK01_GetSaiban_Oya(True, "B", genmSaibanHou.EikyuRenban, wBd.LOT_RENBAN, PO_ErrMsg, 0, 0)
                             If Ret <> 0 Then
                                 GoTo Exit_Function
                             End If
@@ -238,7 +238,7 @@ Partial Public Class CLS_D31_Sir
                     Case enmKouSiji.Upd
                         '空のロットでなくて、DBに登録されていないロットの時＝新規のロット
                         If wBd.LOT_NO.Trim <> "" AndAlso wBd.LOT_RENBAN = 0 Then
-                            Ret = FK01_GetSaiban_Oya(True, "B", genmSaibanHou.eMax, wBd.LOT_RENBAN, PO_ErrMsg, 0, 0)
+                            Ret = FK01_GetSaiban_Oya(True, "B", genmSaibanHou.EikyuRenban, wBd.LOT_RENBAN, PO_ErrMsg, 0, 0)
                             If Ret <> 0 Then
                                 GoTo Exit_Function
                             End If

@@ -323,7 +323,7 @@ Partial Public Class CLS_M42_Sirsk
                 ' SiyoOnTeisi is the only member that is not a stored value. It expands to two
                 ' accepted values, Siyo or TempStop.
                 If .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOnTeisi Then        '使用停止を除く
-                    wSb.AppendLine(" (SK.SIYO_KBN = " & MstDef.defSiyoKbn.Siyo & " OR SK.SIYO_KBN = " & MstDef.defSiyoKbn.TempStop & ") AND ")
+                    wSb.AppendLine(" (SK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoOn & " OR SK.SIYO_KBN = " & FKDef.genmSiyoKbn.SiyoTeisi & ") AND ")
                 Else
                     wSb.AppendLine(" SK.SIYO_KBN = " & CInt(.SiyoKbn) & " AND ")
                 End If

@@ -521,7 +521,7 @@ Partial Public Class CLS_M42_Sirsk
             End If
 
             '通貨コード
-            If PI_Struct.GAIKOKU_FL = genmGaikokuFl.Nihon Then
+            If PI_Struct.GAIKOKU_FL = genmGaikokuFl.Uti Then
                 ' Domestic suppliers are always forced to JPY, overwriting any entered currency.
                 ' PI_Struct is ByRef, so the caller receives the changed value.
                 PI_Struct.TUKA_CD = "JPY"

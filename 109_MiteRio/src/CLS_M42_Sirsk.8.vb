@@ -201,6 +201,8 @@ Partial Public Class CLS_M42_Sirsk
 
 
 End Class
+' MstDef is built once, from 069's copy, in MiteRio.Common
+#If False Then
 Public Module MstDef
 
     'コンボリストマスタから名称を参照
@@ -335,3 +337,4 @@ Public Module MstDef
         End Sub
     End Structure
 End Module
+#End If

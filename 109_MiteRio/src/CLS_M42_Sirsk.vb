@@ -7,6 +7,7 @@ Partial Public Class CLS_M42_Sirsk
 
 #Region "変数・定数の宣言"
     Private Const C_CLASS_NAME As String = "CLS_M42_001"
+    Private Const fncOk As Integer = 0
 
 
     Public m_Com01 As Com01

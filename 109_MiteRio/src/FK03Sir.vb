@@ -554,15 +554,15 @@ Public Module FK03Sir
                 ' normal slips.
                 wkSql.AppendLine(" (CASE SH.SIR_DEN_TYPE_FL ")
                 wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.Normal & " THEN '通常仕入' ")
-                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.Import_Cost & " THEN '輸入経費' ")
-                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.Export_Cost & " THEN '輸出経費' ")
+                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.ImportCost & " THEN '輸入経費' ")
+                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.ExportCost & " THEN '輸出経費' ")
                 wkSql.AppendLine("   ELSE '' ")
                 wkSql.AppendLine("  END) AS SIR_DEN_TYPE_NM, ")
 
                 wkSql.AppendLine(" (CASE SH.SIR_DEN_TYPE_FL ")
                 wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.Normal & " THEN 0 ")
-                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.Import_Cost & " THEN  SIR_DEN_NO ")
-                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.Export_Cost & " THEN  URI_DEN_NO ")
+                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.ImportCost & " THEN  SIR_DEN_NO ")
+                wkSql.AppendLine("   WHEN " & FKDef.genmSirDenTypeFl.ExportCost & " THEN  URI_DEN_NO ")
                 wkSql.AppendLine("   ELSE '' ")
                 wkSql.AppendLine("  END) AS HAIFU_SAKI_DEN_NO, ")
 
@@ -603,8 +603,8 @@ Public Module FK03Sir
                 wkSql.AppendLine("WHERE ")
 
                 If iLoop > 0 Then
-                    ' The history pass reads only rows whose LOG_FL equals genmLogKbn.Delt.
-                    wkSql.AppendLine(" SH.LOG_FL = " & FKDef.genmLogKbn.Delt & " AND ")
+                    ' The history pass reads only rows whose LOG_FL equals genmLogKbn.Delete.
+                    wkSql.AppendLine(" SH.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND ")
                 End If
 
                 '*** WHERE項目追加
@@ -680,13 +680,13 @@ Public Module FK03Sir
                         If wkShitagiX.ToString() <> "" Then
                             wkShitagiX.Append(" OR ")
                         End If
-                        wkShitagiX.AppendLine(" SH.SIR_DEN_TYPE_FL = " & FKDef.genmSirDenTypeFl.Import_Cost & " ")
+                        wkShitagiX.AppendLine(" SH.SIR_DEN_TYPE_FL = " & FKDef.genmSirDenTypeFl.ImportCost & " ")
                     End If
                     If m_JokenFk03Sir.SIR_DEN_TYPE_exportCost Then
                         If wkShitagiX.ToString() <> "" Then
                             wkShitagiX.Append(" OR ")
                         End If
-                        wkShitagiX.AppendLine(" SH.SIR_DEN_TYPE_FL = " & FKDef.genmSirDenTypeFl.Export_Cost & " ")
+                        wkShitagiX.AppendLine(" SH.SIR_DEN_TYPE_FL = " & FKDef.genmSirDenTypeFl.ExportCost & " ")
                     End If
                     wkSql.AppendLine(" (" & wkShitagiX.ToString() & ") AND ")
                 End If

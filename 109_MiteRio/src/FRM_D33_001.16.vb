@@ -9,11 +9,9 @@ Partial Public Class FRM_D33_001
 
 #Region "定数"
 
-    Private Const C_NYULST_EXENAME As String = "FkHb_DL31.exe"
 
 #End Region
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 #Region "ステータスバー メッセージ通達 (バックグラウンド処理中)"
 

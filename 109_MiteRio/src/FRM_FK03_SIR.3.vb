@@ -390,7 +390,7 @@ Partial Public Class FRM_FK03_SIR
                 ' and the grid survive for the next show. In multi-select the remembered row is
                 ' the first row of the first selection block, otherwise it is the active row. It
                 ' is -1 when nothing is selected.
-                If Not m_SansyoInfo.LetFormClose Then
+                If Not FK03Sir.m_SansyoInfo.LetFormClose Then
                     With spd1_Main
                         '閉じさせず隠す（選択行を保存しておく）
                         If m_InitialCond.CanMultiSelect Then
@@ -878,9 +878,9 @@ Partial Public Class FRM_FK03_SIR
             txtDenYmd_To.Text = m_sSearchYmd_2_Def
 
             Select Case m_InitialCond.Default_KeijoFl
-                Case genmFK03InitialCond_KeijoFl.Mi
+                Case FK03Sir.genmFK03InitialCond_KeijoFl.Mi
                     radKeijoFl_Mi.Checked = True
-                Case genmFK03InitialCond_KeijoFl.Sumi
+                Case FK03Sir.genmFK03InitialCond_KeijoFl.Sumi
                     radKeijoFl_Sumi.Checked = True
                 Case Else
                     radKeijoFl_Any.Checked = True

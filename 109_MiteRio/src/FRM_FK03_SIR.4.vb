@@ -294,7 +294,7 @@ Partial Public Class FRM_FK03_SIR
         Dim SelData As gtypFK03Sir = Nothing
         Try
             '-- 既存選択データのクリア
-            m_SansyoInfo.SelLst.Clear()
+            FK03Sir.m_SansyoInfo.SelLst.Clear()
 
 
             If m_InitialCond.CanMultiSelect Then
@@ -313,8 +313,8 @@ Partial Public Class FRM_FK03_SIR
                             ' The grid row number from the selection range is used directly as the
                             ' DataSet row index. This depends on the grid holding the table rows
                             ' in their original order.
-                            Call SetToStruct(m_ds.Tables(0).Rows(i), SelData)
-                            m_SansyoInfo.SelLst.Add(SelData)
+                            Call FK03Sir.SetToStruct(m_ds.Tables(0).Rows(i), SelData)
+                            FK03Sir.m_SansyoInfo.SelLst.Add(SelData)
                         Next
                     Next
                 End With
@@ -328,16 +328,16 @@ Partial Public Class FRM_FK03_SIR
                         Exit Sub
                     End If
 
-                    Call SetToStruct(m_ds.Tables(0).Rows(.ActiveRowIndex), SelData)
-                    m_SansyoInfo.SelLst.Add(SelData)
+                    Call FK03Sir.SetToStruct(m_ds.Tables(0).Rows(.ActiveRowIndex), SelData)
+                    FK03Sir.m_SansyoInfo.SelLst.Add(SelData)
                 End With
             End If
 
 
             ' The form closes only when at least one row was collected. IsSelected tells the
             ' caller whether to read SelLst.
-            If m_SansyoInfo.SelLst.Count > 0 Then
-                m_SansyoInfo.IsSelected = True
+            If FK03Sir.m_SansyoInfo.SelLst.Count > 0 Then
+                FK03Sir.m_SansyoInfo.IsSelected = True
                 Me.Close()
             End If
 

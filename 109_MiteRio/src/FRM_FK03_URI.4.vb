@@ -366,7 +366,7 @@ Partial Public Class FRM_FK03_URI
 
             ' Cleared first so SelLst holds only this selection. If nothing is added, IsSelected
             ' is untouched and the form stays open.
-            m_SansyoInfo.SelLst.Clear()
+            FK03Uri.m_SansyoInfo.SelLst.Clear()
 
             If m_InitialCond.CanMultiSelect Then
                 '複数選択できる場合は「複数選択できる列の値」をすべてリストに追加する
@@ -382,8 +382,8 @@ Partial Public Class FRM_FK03_URI
                     ' table, so every selected row index exists in m_ds.
                     For intRno As Integer = rngSel.Row To (rngSel.Row + rngSel.RowCount - 1)
 
-                        SetToStruct(m_ds.Tables(0).Rows(intRno), typSelected)
-                        m_SansyoInfo.SelLst.Add(typSelected)
+                        FK03Uri.SetToStruct(m_ds.Tables(0).Rows(intRno), typSelected)
+                        FK03Uri.m_SansyoInfo.SelLst.Add(typSelected)
 
                     Next
 
@@ -397,12 +397,12 @@ Partial Public Class FRM_FK03_URI
                     Exit Sub
                 End If
 
-                SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), typSelected)
-                m_SansyoInfo.SelLst.Add(typSelected)
+                FK03Uri.SetToStruct(m_ds.Tables(0).Rows(spd1_Main.ActiveRowIndex), typSelected)
+                FK03Uri.m_SansyoInfo.SelLst.Add(typSelected)
             End If
 
-            If m_SansyoInfo.SelLst.Count > 0 Then
-                m_SansyoInfo.IsSelected = True
+            If FK03Uri.m_SansyoInfo.SelLst.Count > 0 Then
+                FK03Uri.m_SansyoInfo.IsSelected = True
                 Me.Close()
             End If
 

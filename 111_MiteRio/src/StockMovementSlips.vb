@@ -3029,6 +3029,19 @@ Public Class StockMovementSlips
     End Structure
 
 
+    ''' <summary>GetDenpyoLst の結果（0:伝票あり、15:伝票なし）</summary>
+    Public Enum enmGetDenRtn As Integer
+        Exist_Den = 0
+        NotExist_Den = 15
+    End Enum
+
+    ''' <summary>InsertOneDenpyo の結果（0:正常、正:登録済みで警告あり）</summary>
+    Public Enum enmInsOneRtn As Integer
+        INS_OK = 0
+        WanningOut = 1
+        WanningDenNo = 2
+    End Enum
+
     ''' <summary>
     ''' 入出庫伝票更新区分
     ''' </summary>

@@ -46,12 +46,12 @@ Partial Public Class StocktakeEntryForm
                         If Row < m_SpdInfo.DanSuu Then
                         Else
                             Select Case CInt(txtEditorStr_Nm.Tag)       'Case Is は const 定数に対して使用する
-                                Case fldId.備考
+                                Case fldId.BIKOU
                                     ' Marking the key handled first keeps Ctrl+F from also
                                     ' reaching FncItiranKeyDown after the copy.
                                     e.Handled = True
                                     '一つ上の値を取込む
-                                    With m_SpdInfo.Fld(fldId.備考)
+                                    With m_SpdInfo.Fld(fldId.BIKOU)
                                         ' Row is the first sheet row of the current record, so Row
                                         ' - DanSuu is the first row of the record above, and .Dan
                                         ' picks the remark's row inside it. With DanSuu = 1 and
@@ -112,7 +112,7 @@ Partial Public Class StocktakeEntryForm
                         If .SelectedText = .Text Then
 
                             Select Case CInt(txtEditorNum.Tag)
-                                Case fldId.数量実在庫, fldId.重量実在庫          'Case Is は const 定数に対して使用する
+                                Case fldId.TANA_SUR, fldId.TANA_JUR          'Case Is は const 定数に対して使用する
 
                             End Select
                         End If
@@ -305,7 +305,7 @@ Partial Public Class StocktakeEntryForm
     '##############################################################################
     '機能      ：エディタからセルへの転写
     '##############################################################################
-    Private Sub pnlBd_Spd_Leave(sender As Object, e As EventArgs) Handles pnlBd_Spd.Leave
+    Private Sub pnlBd_Spd_Leave(sender As Object, e As EventArgs) Handles _gridPanel.Leave
         ' Leaving the panel around the sheet writes any pending editor value into the cell, so it
         ' is not lost when focus moves outside the list.
         Call CellUpdateFromEditor(Me.ActiveControl)
@@ -495,7 +495,7 @@ Partial Public Class StocktakeEntryForm
             '    →空白cell、クリア処理、新規行挿入の際に初期値として設定する項目の初期値や禁止系フラグを設定する
 
             '   1. 実項目の設定
-            For PI_Fld_No = 0 To fldId.削除
+            For PI_Fld_No = 0 To fldId.CHECK_MK
 
                 With m_SpdInfo.Fld(PI_Fld_No)
                     .Initialize()                   '初期値設定
@@ -508,26 +508,26 @@ Partial Public Class StocktakeEntryForm
 
                     Select Case PI_Fld_No
                         '                    Field列挙体順  'スプレッド上の列                   スタイル（書式）                   新規行挿入時の初期値   スキップ区分                           新規行挿入時の入力可否 入力チェック区分                          エディタコントロール                            表示桁数
-                        Case fldId.商品コード : .Retu = 0 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
-                        Case fldId.商品名 : .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
-                        Case fldId.規格 : .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
-                        Case fldId.産地 : .Retu = 3 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True   'Mod 2013/12/04
-                        Case fldId.入数 : .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = ""      : .IsSkip = True   '2014/04/21 space
-                        Case fldId.単位 : .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
+                        Case fldId.HIN_CD : .Retu = 0 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
+                        Case fldId.HIN_NM1 : .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
+                        Case fldId.KIKAKU : .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
+                        Case fldId.LOT_NO : .Retu = 3 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True   'Mod 2013/12/04
+                        Case fldId.LOT_RENBAN : .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = ""      : .IsSkip = True   '2014/04/21 space
+                        Case fldId.TANI_NM : .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True
                         ' Numeric cells start a new row at 0 as Decimal, while text cells start
                         ' empty.
-                        Case fldId.数量 : .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D      : .IsSkip = True  'Modify 2014/04/21
+                        Case fldId.TYOUBO_SUR : .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D      : .IsSkip = True  'Modify 2014/04/21
                         ' Only the two counted-stock fields set CanEditAsNewRow. Apart from 備考 and
                         ' 削除, they are also the only fields not marked IsSkip, so they are the
                         ' inputs of a row.
-                        Case fldId.数量実在庫 : .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D      : .CanEditAsNewRow = True 'Modify 2014/04/24
-                        Case fldId.数量差 : .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D      : .IsSkip = True   'Add 2013/04/10    'Modify 2014/04/21
-                        Case fldId.重量 : .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D      : .IsSkip = True 'Modify 2014/04/21
-                        Case fldId.重量実在庫 : .Retu = 10 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D      : .CanEditAsNewRow = True 'Modify 2014/04/24
-                        Case fldId.重量差 : .Retu = 11 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D      : .IsSkip = True   'Add 2013/04/10    'Modify 2014/04/21
-                        Case fldId.取込日時 : .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True  'Add 2020/04/16
-                        Case fldId.備考 : .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case fldId.削除 : .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False   'Modify 2019/08/08
+                        Case fldId.TANA_SUR : .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D      : .CanEditAsNewRow = True 'Modify 2014/04/24
+                        Case fldId.GAP_SUR : .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D      : .IsSkip = True   'Add 2013/04/10    'Modify 2014/04/21
+                        Case fldId.TYOUBO_JUR : .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D      : .IsSkip = True 'Modify 2014/04/21
+                        Case fldId.TANA_JUR : .Retu = 10 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D      : .CanEditAsNewRow = True 'Modify 2014/04/24
+                        Case fldId.GAP_JUR : .Retu = 11 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D      : .IsSkip = True   'Add 2013/04/10    'Modify 2014/04/21
+                        Case fldId.GENKA_HOU_NM : .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""      : .IsSkip = True  'Add 2020/04/16
+                        Case fldId.BIKOU : .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                        Case fldId.CHECK_MK : .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False   'Modify 2019/08/08
 
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
@@ -553,7 +553,7 @@ Partial Public Class StocktakeEntryForm
             ' since only one dan per column is used.
             PI_Sort_Dan = -1
 
-            For PI_Fld_No = fldId.採番用SEQ To fldId.採番用SEQ
+            For PI_Fld_No = fldId.Dummy To fldId.Dummy
 
                 PI_Sort_Dan += 1            '段を進める
                 If PI_Sort_Dan > 0 Then     '１スペース保険
@@ -575,7 +575,7 @@ Partial Public Class StocktakeEntryForm
 
                     Select Case PI_Fld_No
                         '                    Field列挙体順  'スプレッド上の列                   スタイル（書式）                   新規行挿入時の初期値   スキップ区分 新規行挿入時の入力可否 入力チェック区分  エディタコントロール  表示桁数
-                        Case fldId.採番用SEQ : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0D
+                        Case fldId.Dummy : .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0D
 
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
@@ -631,7 +631,7 @@ Partial Public Class StocktakeEntryForm
 
             PO_ErrMsg = ""
 
-            With m_SpdInfo.Fld(fldId.規格)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' This reads the Dan and Retu of the 規格 field, so it has to run after SetSpdInfo
                 ' has filled m_SpdInfo.Fld.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE      '企画タイトル

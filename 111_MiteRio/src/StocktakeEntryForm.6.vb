@@ -70,7 +70,7 @@ Partial Public Class StocktakeEntryForm
             With Me.txtTanCd
                 ' The warehouse's sales staff code is the default only when the input setting is
                 ' SelDef and that code is not blank. Otherwise the current input user is used.
-                If FK01.gunyINP_TAN_KBN = FKDef.genmInpKbn.SelDef AndAlso _
+                If FK01.gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master AndAlso _
                     Trim(m_Souko.EIG_TNT_CD) <> "" Then
                     .Text = Trim(m_Souko.EIG_TNT_CD)
                 Else

@@ -65,6 +65,8 @@ Partial Public Class StocktakeEntryForm
 
     '表示段数１行（明細グリッド用）※仮
     Private Const C_SPD_DANSUU_ONELINE As Integer = 1
+    Private Const STC_OK As Integer = 0
+    Private Const STC_FAIL As Integer = -255
 
     'セルスタイル名（一覧表スプレッド用）
     Private Const C_STYLENAME_CHK As String = "styChk"

@@ -334,7 +334,7 @@ Partial Public Class StocktakeEntryForm
               , btnF11.GotFocus _
               , btnF12.GotFocus _
               , radLotFl_Normal.GotFocus _
-              , radLotFl_Lot.GotFocus
+              , LotRadio.GotFocus
 
         '説明文設定
         ShowSetumei(DirectCast(sender, Control).Name, -1, -1)
@@ -401,7 +401,7 @@ Partial Public Class StocktakeEntryForm
               , txtHinCd_To.KeyDown _
               , txtHinBnrCd.KeyDown _
               , radLotFl_Normal.KeyDown _
-              , radLotFl_Lot.KeyDown
+              , LotRadio.KeyDown
 
         ' While a drop-down is open the keys belong to it, so Enter must not move focus.
         If CtlDef.GetCustomControlIsDroppedDown(sender) = True Then Exit Sub

@@ -416,7 +416,7 @@ Partial Class OpeningStockForm
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = MiteRio.ItemSearch.FK02Siyokbn.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.Size = New System.Drawing.Size(63, 23)
         Me.txtSoukoCd.TabIndex = 3
@@ -445,7 +445,7 @@ Partial Class OpeningStockForm
         Me.txtHinCd.orgNeedKeyDownSansyo = True
         Me.txtHinCd.orgNeedValidCheck = True
         Me.txtHinCd.orgNeedZaikoYou = True
-        Me.txtHinCd.orgSiyoFlg = MiteRio.ItemSearch.FK02Siyokbn.SiyoAll
+        Me.txtHinCd.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd.Size = New System.Drawing.Size(147, 23)
         Me.txtHinCd.TabIndex = 0

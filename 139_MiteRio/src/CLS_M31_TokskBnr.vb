@@ -32,7 +32,7 @@ Public Class CLS_M31_TokskBnr
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetTokskBnr(ByVal PI_Kbn As String,
-                            ByRef PO_DataList As List(Of MasterDefs.BannerRecord),
+                            ByRef PO_DataList As List(Of MstDef.gtypBnr),
                             ByRef PO_ErrMsg As String) As Integer
 
         Const C_THIS_METHOD_NAME As String = "GetTokskBnr"
@@ -40,7 +40,7 @@ Public Class CLS_M31_TokskBnr
         Dim Com01Err As Com01Def.Com01Err
         Dim strSql As String
         Dim ds As DataSet = Nothing
-        Dim typData As New MasterDefs.BannerRecord
+        Dim typData As New MstDef.gtypBnr
 
         GetTokskBnr = -255
 
@@ -122,7 +122,7 @@ Public Class CLS_M31_TokskBnr
     ''' <param name="PI_DataRow"></param>
     ''' <param name="PO_Struct"></param>
     ''' <remarks></remarks>
-    Private Sub SetToStruct(ByRef PI_DataRow As DataRow, ByRef PO_Struct As MasterDefs.BannerRecord)
+    Private Sub SetToStruct(ByRef PI_DataRow As DataRow, ByRef PO_Struct As MstDef.gtypBnr)
 
         ' The record is reset first, so every field comes from this row alone.
         PO_Struct.Initialize()
@@ -291,7 +291,7 @@ Public Class CLS_M31_TokskBnr
     ''' <remarks></remarks>
     Public Function GetOneTokskBnr(ByVal PI_Kbn As String,
                                ByVal PI_Cd As String,
-                               ByRef PO_Data As MasterDefs.BannerRecord,
+                               ByRef PO_Data As MstDef.gtypBnr,
                                ByRef PO_ErrMsg As String) As Integer
 
         Const C_THIS_METHOD_NAME As String = "GetOneTokskBnr"
@@ -363,7 +363,7 @@ Public Class CLS_M31_TokskBnr
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function FncInsert(ByRef PI_AddStruct As MasterDefs.BannerRecord,
+    Public Function FncInsert(ByRef PI_AddStruct As MstDef.gtypBnr,
                                ByRef PI_CanCommit As Boolean,
                                ByRef PO_ErrMsg As String) As Integer
 
@@ -498,7 +498,7 @@ Public Class CLS_M31_TokskBnr
     ''' <param name="PO_ErrMsg"></param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Function FncUpdate(ByRef PI_UpdStruct As MasterDefs.BannerRecord,
+    Public Function FncUpdate(ByRef PI_UpdStruct As MstDef.gtypBnr,
                                ByRef PI_CanCommit As Boolean,
                                ByRef PO_ErrMsg As String) As Integer
 

@@ -85,7 +85,7 @@ Partial Public Class CLS_M52_Hin
             ' only as long as the enclosing transaction. With PI_CanCommit False the caller must
             ' already hold one. Its codes pass through unchanged: -150 row gone, -100 counter
             ' changed, -255 otherwise.
-            If intLockRetCode <> FKCom.RET_OK Then
+            If intLockRetCode <> FK01.RTN_OK Then
                 intRetCode = intLockRetCode
                 GoTo FncUpdateSoukoHin_Exit
             End If
@@ -145,7 +145,7 @@ Partial Public Class CLS_M52_Hin
                 IsDoTransaction = False
             End If
 
-            intRetCode = FKCom.RET_OK
+            intRetCode = FK01.RTN_OK
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace()
@@ -156,7 +156,7 @@ Partial Public Class CLS_M52_Hin
             ' Rolls back only a transaction this method began; with PI_CanCommit False the caller
             ' decides. intRetCode stays -255 on any exception or early GoTo, so those paths roll
             ' back too.
-            If intRetCode <> FKCom.RET_OK And PI_CanCommit = True And IsDoTransaction = True Then
+            If intRetCode <> FK01.RTN_OK And PI_CanCommit = True And IsDoTransaction = True Then
                 m_Com01.RollBack()
                 IsDoTransaction = False
             End If
@@ -220,7 +220,7 @@ FncUpdateSoukoHin_Exit:
             ds.Dispose()
             ds = Nothing
 
-            intRetCode = FKCom.RET_OK
+            intRetCode = FK01.RTN_OK
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace()
@@ -310,7 +310,7 @@ FncLockSoukoHinMyRec_Exit:
             ds.Dispose()
             ds = Nothing
 
-            intRetCode = FKCom.RET_OK
+            intRetCode = FK01.RTN_OK
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace()
@@ -423,7 +423,7 @@ GetHin_NotSoukoRegist_Exit:
                 IsDoTransaction = False
             End If
 
-            intRetCode = FKCom.RET_OK
+            intRetCode = FK01.RTN_OK
 
 
         Catch ex As Exception
@@ -432,7 +432,7 @@ GetHin_NotSoukoRegist_Exit:
             GoTo FncInsertSoukoHin_Exit
 
         Finally
-            If intRetCode <> FKCom.RET_OK And PI_CanCommit = True And IsDoTransaction = True Then
+            If intRetCode <> FK01.RTN_OK And PI_CanCommit = True And IsDoTransaction = True Then
                 m_Com01.RollBack()
                 IsDoTransaction = False
             End If
@@ -459,12 +459,12 @@ FncInsertSoukoHin_Exit:
             ' Any failure code from the inner insert (-100, -115, -255) becomes -255 here; only
             ' PO_ErrMsg keeps the detail. All fields except the two codes keep the values
             ' Initialize gives them.
-            If FncInsertSoukoHin(Struct, PI_CanCommit, PO_ErrMsg) < FKCom.RET_OK Then
+            If FncInsertSoukoHin(Struct, PI_CanCommit, PO_ErrMsg) < FK01.RTN_OK Then
 
                 GoTo FncInsertSoukoHin_Exit
             End If
 
-            intRetCode = FKCom.RET_OK
+            intRetCode = FK01.RTN_OK
 
 
         Catch ex As Exception
@@ -513,7 +513,7 @@ FncInsertSoukoHin_Exit:
                 PI_Struct.DAIJIN_KARI_HJO = ""
             End If
 
-            intRetCode = FKCom.RET_OK
+            intRetCode = FK01.RTN_OK
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace()
@@ -575,7 +575,7 @@ FncInsertSoukoHin_Exit:
                 GoTo CheckCd_Lower_Exit
             End If
 
-            intRetCode = FKCom.RET_OK '存在
+            intRetCode = FK01.RTN_OK '存在
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace()

@@ -29,7 +29,7 @@ Public Class Ctl_ColorRadio
         If m_Focused Then
             MyBase.BackColor = CtlDef.focusBackColor
         ElseIf m_BaseBackColor.IsEmpty Then
-            MyBase.ResetBackColor()
+            MyBase.BackColor = Color.Empty
         Else
             MyBase.BackColor = m_BaseBackColor
         End If

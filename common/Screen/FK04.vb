@@ -149,6 +149,7 @@ Public Module FK04
                         AddItem(cbo, If(IsDBNull(r("NM")), "", r("NM").ToString.Trim), If(IsDBNull(r("CD")), "", r("CD").ToString.Trim))
                     Next
                 End If
+                If cbo.Items.Count > 0 Then cbo.SelectedIndex = 0
             Next
             Return 0
         Catch ex As Exception
