@@ -11,6 +11,9 @@ if [ -f stubs/sqlserver/start.sh ]; then
     bash stubs/sqlserver/start.sh
 fi
 
+# the stand-in printer device (stubs/printer)
+bash stubs/printer/start.sh >/dev/null 2>&1 || true
+
 if [ -n "$1" ]; then
     EXE=bin/FkHb_$1.exe
 else
