@@ -232,24 +232,27 @@ Public Class Com01
         End If
         If ds Is Nothing Then ds = New DataSet
         Dim nm As String = If(tableName Is Nothing OrElse tableName = "", "Table", tableName)
-        Try
-            If Open() <> Com01Def.Com01Err.Ok Then Return Com01Def.Com01Err.Err
-            Using cmd As SqlCommand = NewCommand(sql, prms)
-                Using da As New SqlDataAdapter(cmd)
-                    Dim cnt As Integer = da.Fill(ds, nm)
-                    cmd.Parameters.Clear()
-                    If Not ds.Tables.Contains(nm) Then ds.Tables.Add(nm)
-                    If cnt = 0 Then Return Com01Def.Com01Err.Inv
+        ' 同じ接続を画面とバックグラウンド処理が使うので、一度に一つずつ実行する
+        SyncLock Me
+            Try
+                If Open() <> Com01Def.Com01Err.Ok Then Return Com01Def.Com01Err.Err
+                Using cmd As SqlCommand = NewCommand(sql, prms)
+                    Using da As New SqlDataAdapter(cmd)
+                        Dim cnt As Integer = da.Fill(ds, nm)
+                        cmd.Parameters.Clear()
+                        If Not ds.Tables.Contains(nm) Then ds.Tables.Add(nm)
+                        If cnt = 0 Then Return Com01Def.Com01Err.Inv
+                    End Using
                 End Using
-            End Using
-            Return Com01Def.Com01Err.Ok
-        Catch ex As SqlException
-            Return SqlErr("ExecuteAdapter", ex, sql)
-        Catch ex As Exception
-            m_errMsg = ex.Message
-            WriteErrLog("ExecuteAdapter", ex.Message, sql)
-            Return Com01Def.Com01Err.Err
-        End Try
+                Return Com01Def.Com01Err.Ok
+            Catch ex As SqlException
+                Return SqlErr("ExecuteAdapter", ex, sql)
+            Catch ex As Exception
+                m_errMsg = ex.Message
+                WriteErrLog("ExecuteAdapter", ex.Message, sql)
+                Return Com01Def.Com01Err.Err
+            End Try
+        End SyncLock
     End Function
 
     ''' <summary>更新系 SQL を実行する</summary>
@@ -267,20 +270,23 @@ Public Class Com01
             m_errMsg = "SQL文が指定されていません。"
             Return Com01Def.Com01Err.ArgErr
         End If
-        Try
-            If Open() <> Com01Def.Com01Err.Ok Then Return Com01Def.Com01Err.Err
-            Using cmd As SqlCommand = NewCommand(sql, prms)
-                affected = cmd.ExecuteNonQuery()
-                cmd.Parameters.Clear()
-            End Using
-            Return Com01Def.Com01Err.Ok
-        Catch ex As SqlException
-            Return SqlErr("RunSql", ex, sql)
-        Catch ex As Exception
-            m_errMsg = ex.Message
-            WriteErrLog("RunSql", ex.Message, sql)
-            Return Com01Def.Com01Err.Err
-        End Try
+        ' 同じ接続を画面とバックグラウンド処理が使うので、一度に一つずつ実行する
+        SyncLock Me
+            Try
+                If Open() <> Com01Def.Com01Err.Ok Then Return Com01Def.Com01Err.Err
+                Using cmd As SqlCommand = NewCommand(sql, prms)
+                    affected = cmd.ExecuteNonQuery()
+                    cmd.Parameters.Clear()
+                End Using
+                Return Com01Def.Com01Err.Ok
+            Catch ex As SqlException
+                Return SqlErr("RunSql", ex, sql)
+            Catch ex As Exception
+                m_errMsg = ex.Message
+                WriteErrLog("RunSql", ex.Message, sql)
+                Return Com01Def.Com01Err.Err
+            End Try
+        End SyncLock
     End Function
 
     ''' <summary>トランザクション開始</summary>

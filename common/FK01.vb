@@ -20,6 +20,14 @@ Public Module FK01
     Public Const RTN_OK As Integer = 0
     Public Const RTN_ERR As Integer = -255
     Public Const RTN_ERR_EXCEPTION As Integer = -255
+    Public Const RTN_NG As Integer = -255
+    ''' <summary>他端末で更新済み（カウンター不一致）</summary>
+    Public Const RTN_MOT As Integer = -100
+    ''' <summary>他端末で削除済み</summary>
+    Public Const RTN_INV As Integer = -150
+    ''' <summary>メッセージの改行（C_CRLF2 は空行を挟む改行）</summary>
+    Public Const C_CRLF As String = vbCrLf
+    Public Const C_CRLF2 As String = vbCrLf & vbCrLf
 
     Public Const RC_SUB_NORMAL_END As Integer = 0
     Public Const RC_SUB_INTERNAL_ERR As Integer = -255
@@ -31,6 +39,8 @@ Public Module FK01
     Public Const IDX_SIME_1 As Integer = 1
     Public Const IDX_SIME_2 As Integer = 2
     Public Const IDX_SIME_3 As Integer = 3
+    Public Const IDX_KET_1 As Integer = 0     '決算（KET_*）の添字：中間決算
+    Public Const IDX_KET_2 As Integer = 1     '決算（KET_*）の添字：本決算
 
     '与信チェック
     Public Const CHECK_YOSINGAKU_KYAKUSAKI As Integer = 1

@@ -239,7 +239,7 @@ Partial Class ForeignExpenseListForm
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = Lornefen.API.FK02.FK02Siyokbn.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.Size = New System.Drawing.Size(60, 19)
         Me.txtSoukoCd.TabIndex = 7
@@ -306,7 +306,7 @@ Partial Class ForeignExpenseListForm
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
-        Me.txtHinCdTo.orgSiyoFlg = Lornefen.API.FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdTo.Size = New System.Drawing.Size(134, 19)
         Me.txtHinCdTo.TabIndex = 9
@@ -343,7 +343,7 @@ Partial Class ForeignExpenseListForm
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
-        Me.txtHinCdFr.orgSiyoFlg = Lornefen.API.FK02.FK02Siyokbn.SiyoAll
+        Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdFr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdFr.TabIndex = 8
@@ -399,7 +399,7 @@ Partial Class ForeignExpenseListForm
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = Lornefen.API.FK02.FK02Siyokbn.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtSirskCd.TabIndex = 6

@@ -30,7 +30,7 @@ Module BillingClosingUpdater
     '   売上データ
     Private m_UriLst As New Generic.List(Of CLS_D11_Uri.gtypUriHd)
     '   入金データ
-    Private m_NykLst As New Generic.List(Of ReceiptHeaderData.gtypNykHd)
+    Private m_NykLst As New Generic.List(Of ReceiptDataAccess.ReceiptHeader)
 
     ' 画面固有のメンバー  ---------------------
     Private m_frmSyori As FRM_COM09_001 = Nothing            ' 処理中フォーム
@@ -47,7 +47,7 @@ Module BillingClosingUpdater
     Public g_clsToksk As CLS_M32_Toksk                  ' マスタ処理クラス
 
     Public g_clsUri As CLS_D11_Uri                      ' 売上データ処理クラス
-    Public ReceiptHeaderAccess As ReceiptHeaderData     ' 入金データ処理クラス
+    Public ReceiptHeaderAccess As ReceiptDataAccess     ' 入金データ処理クラス
 
     Public g_Toksk As CLS_M32_Toksk.gtypToksk      ' 請求先マスタデータ
 
@@ -450,8 +450,8 @@ PROC_EXIT:
         ReadNykData = -255
 
         Dim rtn As Integer
-        Dim NykHd As ReceiptHeaderData.gtypNykHd
-        NykHd = New ReceiptHeaderData.gtypNykHd
+        Dim NykHd As ReceiptDataAccess.ReceiptHeader
+        NykHd = New ReceiptDataAccess.ReceiptHeader
 
         Dim OldSimeYmd As String
 
@@ -515,7 +515,7 @@ PROC_EXIT:
                     NykHd.SIME_YMD = NewSimeYmd
                     ' Receipt records only ever get Upd here, never Del, and only the Tok counter
                     ' is reset.
-                    NykHd.KousinSiji = ReceiptHeaderData.enmKouSiji.Upd
+                    NykHd.KousinSiji = ReceiptDataAccess.EditKind.Update
                     ' キャンセルビットを未計算状態に
                     NykHd.CNTER_Tok = -1
                 End If
@@ -585,9 +585,7 @@ PROC_EXIT:
                 Select Case UriHd.KousinSiji
 
                     Case CLS_D11_Uri.enmKouSiji.Upd
-                        ' The server time goes in both date arguments, and KEIJO_FL is passed back
-                        ' as loaded.
-                        rtn = g_clsUri.UpdateOneDenpyo(UriHd, PI_MntYmd, False, UriHd.KEIJO_FL, PI_MntYmd, PO_ErrMsg, False, True)
+                        rtn = g_clsUri.UpdateOneDenpyo(UriHd, PI_MntYmd, False, PO_ErrMsg, False, True)
                         If rtn <> 0 Then
                             GoTo PROC_EXIT
                         End If
@@ -645,8 +643,8 @@ PROC_EXIT:
 
         Dim rtn As Integer
 
-        Dim NykHd As ReceiptHeaderData.gtypNykHd
-        NykHd = New ReceiptHeaderData.gtypNykHd
+        Dim NykHd As ReceiptDataAccess.ReceiptHeader
+        NykHd = New ReceiptDataAccess.ReceiptHeader
 
         Try
             PO_ErrMsg = ""
@@ -657,7 +655,7 @@ PROC_EXIT:
                 NykHd = m_NykLst(v)
 
                 ' Only Upd is acted on. Skip records pass through unwritten.
-                If NykHd.KousinSiji = ReceiptHeaderData.enmKouSiji.Upd Then
+                If NykHd.KousinSiji = ReceiptDataAccess.EditKind.Update Then
 
                     rtn = ReceiptHeaderAccess.UpdateOneDenpyo(NykHd, PI_MntYmd, False, PO_ErrMsg)
                     If rtn <> 0 Then
@@ -858,25 +856,25 @@ PROC_EXIT:
     End Sub
 
     '   関数の機能   : 実行ログファイルへの入金データ読み込み結果の書出し
-    '   構文         : Private Sub WriteJikkouLog_Nyk(ByVal PI_NykHd As ReceiptHeaderData.gtypNykHd, _
+    '   構文         : Private Sub WriteJikkouLog_Nyk(ByVal PI_NykHd As ReceiptDataAccess.ReceiptHeader, _
     '                                                 ByVal PI_OldSimeYmd As String)
     '   
     '   機能説明     : 入金データの１レコードに対する処理種別(KousinSiji)を、
     '                  旧締日とともに書出します。
     '
-    Private Sub WriteJikkouLog_Nyk(ByVal PI_NykHd As ReceiptHeaderData.gtypNykHd, _
+    Private Sub WriteJikkouLog_Nyk(ByVal PI_NykHd As ReceiptDataAccess.ReceiptHeader, _
                                    ByVal PI_OldSimeYmd As String)
 
         Dim Kousu As String = "----"
 
         Select Case PI_NykHd.KousinSiji
 
-            Case ReceiptHeaderData.enmKouSiji.Skip                                    ' Skip:処理なし
+            Case ReceiptDataAccess.EditKind.Skip                                    ' Skip:処理なし
 
-            Case ReceiptHeaderData.enmKouSiji.Del                                     ' Del:削除
+            Case ReceiptDataAccess.EditKind.Del                                     ' Del:削除
                 Kousu = "削除"
 
-            Case ReceiptHeaderData.enmKouSiji.Upd                                     ' Upd:更新
+            Case ReceiptDataAccess.EditKind.Update                                     ' Upd:更新
                 Kousu = "更新"
 
             Case Else

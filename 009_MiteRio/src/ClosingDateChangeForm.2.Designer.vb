@@ -36,7 +36,7 @@ Partial Public Class ClosingDateChangeForm
     Friend WithEvents cboSimeYmd1_New As Ctl_GcColorCombo
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents Label14 As System.Windows.Forms.Label
-    Friend WithEvents billingConfirmDateLabel As System.Windows.Forms.Label
+    Friend WithEvents lblSeiqKakuteiYmd As System.Windows.Forms.Label
     Friend WithEvents lblSeiqKakuteiYmd_Title As System.Windows.Forms.Label
     Friend WithEvents lblSeiqSimYmd As System.Windows.Forms.Label
     Friend WithEvents Label11 As System.Windows.Forms.Label

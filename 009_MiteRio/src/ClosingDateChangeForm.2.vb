@@ -42,11 +42,11 @@ Partial Public Class ClosingDateChangeForm
             '//売上データクラスインスタンス生成
             g_clsUri = New CLS_D11_Uri(gcnnMain)
             '//仕入データクラスインスタンス生成
-            PurchaseDataServiceInstance = New PurchaseDataService(gcnnMain)
+            PurchaseDataServiceInstance = New CLS_D31_Sir(gcnnMain)
             '//入金データクラスインスタンス生成
-            ReceiptHeaderAccess = New ReceiptHeaderData(gcnnMain)
+            ReceiptHeaderAccess = New ReceiptDataAccess(gcnnMain)
             '//出金データクラスインスタンス生成
-            PaymentDataServiceInstance = New PaymentDataService(gcnnMain)
+            PaymentDataServiceInstance = New CLS_D81_Sha(gcnnMain)
 
         Catch ex As Exception
             ' Frame 0 is this method itself, not the frame where the exception was raised, so the

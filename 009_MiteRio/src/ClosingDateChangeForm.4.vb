@@ -197,7 +197,7 @@ Partial Public Class ClosingDateChangeForm
                  cboSimeYmd3_New.Name
                 ' The hint follows the SIME_TYPE of whichever master is targeted. Codes 91 to 97
                 ' match the weekly list built in SubModeSyousaiInp.
-                If (g_Target.MstType = MstType.Seiksk AndAlso g_Toksk.SIME_TYPE = FKDef.genmSimeType.Syu) OrElse _
+                If (g_Target.MstType = MstType.Seqsk AndAlso g_Toksk.SIME_TYPE = FKDef.genmSimeType.Syu) OrElse _
                    (g_Target.MstType = MstType.Sihsk AndAlso g_Sirsk.SIME_TYPE = FKDef.genmSimeType.Syu) Then
                     lblSetumei.Text = "【締日】リストから選択してください。91=月曜、92=火曜、93=水曜、94=木曜、95=金曜、96=土曜、97=日曜です"
                 Else

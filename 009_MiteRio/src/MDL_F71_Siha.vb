@@ -1,7 +1,7 @@
 Module MDL_F71_Siha
     Public g_clsSirsk As CLS_M42_Sirsk
-    Public PurchaseDataServiceInstance As PurchaseDataService
-    Public PaymentDataServiceInstance As PaymentDataService
+    Public PurchaseDataServiceInstance As CLS_D31_Sir
+    Public PaymentDataServiceInstance As CLS_D81_Sha
 
     Public g_Sirsk As CLS_M42_Sirsk.gtypSirsk
     Public g_SirskSimeYmdChkArgs As FK01.gtypSimeYmdChkArgs
@@ -47,8 +47,8 @@ Module MDL_F71_Siha
     ''' These lists are filled by the read passes and consumed by the update passes. Both read
     ''' passes must run before either update pass.
     ''' </summary>
-    Private m_SirLst As New List(Of PurchaseDataService.PurchaseHeader)
-    Private m_ShaLst As New List(Of PaymentDataService.PaymentHeader)
+    Private m_SirLst As New List(Of CLS_D31_Sir.gtypSirHd)
+    Private m_ShaLst As New List(Of CLS_D81_Sha.gtypShaHd)
     Private m_frmSyori As FRM_COM09_001 = Nothing
     ''' <summary>
     ''' The log file is open only for the duration of SimeYmdUpd_Siha. The WriteJikkouLog helpers
@@ -242,7 +242,7 @@ exit_err:
         Const FUNCTION_NAME As String = "ReadSirData"
         Dim intRtn As Integer = -255
         Dim intSubRtn As Integer
-        Dim udtSirHd As New PurchaseDataService.PurchaseHeader
+        Dim udtSirHd As New CLS_D31_Sir.gtypSirHd
         Dim strOldSimeYmd As String
         Dim strNewSimeYmd As String
         Dim intCnt As Integer
@@ -285,7 +285,7 @@ exit_err:
                 ' closing date, whatever their slip date.
                 If udtSirHd.DEN_NO = 999999999 Then
                     'ゼロ伝票の場合
-                    udtSirHd.KousinSiji = PurchaseDataService.PurchaseUpdateKind.Del
+                    udtSirHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Del
 
                     udtSirHd.CNTER_Htu = -1
                     udtSirHd.CNTER_Jyu = -1
@@ -322,7 +322,7 @@ exit_err:
                     ' does not change keeps the update kind it was read with, and is only logged.
                     If Com06.Com06_DDto99(udtSirHd.SIME_YMD) <> strNewSimeYmd Then
                         udtSirHd.SIME_YMD = strNewSimeYmd
-                        udtSirHd.KousinSiji = PurchaseDataService.PurchaseUpdateKind.Upd
+                        udtSirHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Upd
 
                         udtSirHd.CNTER_Htu = -1
                         udtSirHd.CNTER_Jyu = -1
@@ -367,7 +367,7 @@ exit_err:
         Const FUNCTION_NAME As String = "ReadShaData"
         Dim intRtn As Integer = -255
         Dim intSubRtn As Integer
-        Dim udtShaHd As New PaymentDataService.PaymentHeader
+        Dim udtShaHd As New CLS_D81_Sha.gtypShaHd
         Dim strOldSimeYmd As String
         Dim strNewSimeYmd As String
         Dim intCnt As Integer
@@ -430,7 +430,7 @@ exit_err:
 
                 If Com06.Com06_DDto99(udtShaHd.SIME_YMD) <> strNewSimeYmd Then
                     udtShaHd.SIME_YMD = strNewSimeYmd
-                    udtShaHd.KousinSiji = PaymentDataService.PaymentUpdateKind.Upd
+                    udtShaHd.KousinSiji = CLS_D81_Sha.enmKouSiji.Upd
 
                     udtShaHd.CNTER_Sir = -1
                 End If
@@ -470,7 +470,7 @@ exit_err:
         Const FUNCTION_NAME As String = "UpdateSirData"
         Dim intRtn As Integer = -255
         Dim intSubRtn As Integer
-        Dim udtSirHd As New PurchaseDataService.PurchaseHeader
+        Dim udtSirHd As New CLS_D31_Sir.gtypSirHd
         Dim intCnt As Integer
 
         Try
@@ -480,7 +480,7 @@ exit_err:
             For intCnt = 0 To m_SirLst.Count - 1
 
                 udtSirHd = m_SirLst.Item(intCnt)
-                If udtSirHd.KousinSiji = PurchaseDataService.PurchaseUpdateKind.Upd Then
+                If udtSirHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Upd Then
                     intSubRtn = PurchaseDataServiceInstance.UpdateOneDenpyo( _
                                         udtSirHd _
                                         , PI_MntYmd _
@@ -491,7 +491,7 @@ exit_err:
                     ' On failure the service's message is left in PO_ErrMsg and intRtn stays at
                     ' -255, which the caller treats as an error.
                     If intSubRtn = 0 Then GoTo NextDen Else GoTo LoopOut
-                ElseIf udtSirHd.KousinSiji = PurchaseDataService.PurchaseUpdateKind.Del Then
+                ElseIf udtSirHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Del Then
                     intSubRtn = PurchaseDataServiceInstance.DeleteOneDenpyo_IkkatuZei( _
                                         udtSirHd _
                                         , PI_MntYmd _
@@ -531,7 +531,7 @@ LoopOut:
         Const FUNCTION_NAME As String = "UpdateShaData"
         Dim intRtn As Integer = -255
         Dim intSubRtn As Integer
-        Dim udtShaHd As New PaymentDataService.PaymentHeader
+        Dim udtShaHd As New CLS_D81_Sha.gtypShaHd
         Dim intCnt As Integer
 
         Try
@@ -542,7 +542,7 @@ LoopOut:
             For intCnt = 0 To m_ShaLst.Count - 1
 
                 udtShaHd = m_ShaLst.Item(intCnt)
-                If udtShaHd.KousinSiji = PaymentDataService.PaymentUpdateKind.Upd Then
+                If udtShaHd.KousinSiji = CLS_D81_Sha.enmKouSiji.Upd Then
                     ' Payment headers have only an update path. The read pass never marks one for
                     ' deletion.
                     intSubRtn = PaymentDataServiceInstance.UpdateOneDenpyo( _
@@ -666,14 +666,14 @@ exit_err:
 
     End Sub
 
-    Private Sub WriteJikkouLog_Sir(ByVal PI_SirHd As PurchaseDataService.PurchaseHeader, ByVal PI_OldSimeYmd As String)
+    Private Sub WriteJikkouLog_Sir(ByVal PI_SirHd As CLS_D31_Sir.gtypSirHd, ByVal PI_OldSimeYmd As String)
         Dim strKoushinYouhi As String = "----"
 
         With PI_SirHd
             Select Case .KousinSiji
-                Case PurchaseDataService.PurchaseUpdateKind.Del
+                Case CLS_D31_Sir.enmKouSiji.Del
                     strKoushinYouhi = "削除"
-                Case PurchaseDataService.PurchaseUpdateKind.Upd
+                Case CLS_D31_Sir.enmKouSiji.Upd
                     strKoushinYouhi = "更新"
                 Case Else
             End Select
@@ -699,14 +699,14 @@ exit_err:
 
     End Sub
 
-    Private Sub WriteJikkouLog_Sha(ByVal PI_ShaHd As PaymentDataService.PaymentHeader, ByVal PI_OldSimeYmd As String)
+    Private Sub WriteJikkouLog_Sha(ByVal PI_ShaHd As CLS_D81_Sha.gtypShaHd, ByVal PI_OldSimeYmd As String)
         Dim strKoushinYouhi As String = "----"
 
         With PI_ShaHd
             Select Case .KousinSiji
-                Case PaymentDataService.PaymentUpdateKind.Del
+                Case CLS_D81_Sha.enmKouSiji.Del
                     strKoushinYouhi = "削除"
-                Case PaymentDataService.PaymentUpdateKind.Upd
+                Case CLS_D81_Sha.enmKouSiji.Upd
                     strKoushinYouhi = "更新"
                 Case Else
             End Select

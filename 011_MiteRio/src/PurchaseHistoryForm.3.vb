@@ -160,7 +160,7 @@ Partial Public Class PurchaseHistoryForm
                 If Trim(txtDenNo.Text) = "" Then
                     ' The lookup returns 0 only when a record was chosen. The list is read only in
                     ' that case, so a cancel never indexes an empty list.
-                    nRtn = FK03Sir.ShowSansyo(Me, fk03WinSir, FK03Sir.genmFK03InitialCond_DenpyouKbn.Sir_DR31, 0, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.Include)
+                    nRtn = FK03Sir.ShowSansyo(Me, fk03WinSir, FK03Sir.genmFK03SirDenTypeBit.Normal, 0, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.Include)
                     ' This brings this form back to the front after the lookup dialog closes.
                     FK01_FncToTopGamen(Me.Handle, "")
                     If nRtn = 0 Then
@@ -199,7 +199,7 @@ Partial Public Class PurchaseHistoryForm
                 e.Handled = True
                 ' Unlike Enter, Space and F4 always open the lookup, even when a number is already
                 ' entered.
-                nRtn = FK03Sir.ShowSansyo(Me, fk03WinSir, FK03Sir.genmFK03InitialCond_DenpyouKbn.Sir_DR31, 0, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.Include)
+                nRtn = FK03Sir.ShowSansyo(Me, fk03WinSir, FK03Sir.genmFK03SirDenTypeBit.Normal, 0, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.Include)
                 FK01_FncToTopGamen(Me.Handle, "")
                 If nRtn = 0 Then
                     txtDenNo.Text = CStr(fk03WinSir(0).DEN_NO)

@@ -44,7 +44,7 @@ Partial Public Class PurchaseHistoryForm
                 .ColCnt_Dsp = 0         '確定後の表示列数
                 .ColCnt_All = 0         '確定後の全列数（非表示含む）
                 ' There are 32 cases below, one per displayed field; the single hidden field
-                ' HIDEZUM brings the total to 33.
+                ' Dummy brings the total to 33.
                 .FldCnt_Dsp = 32        '表示項目数
                 .FldCnt_All = 33        '全項目数（非表示含む）
                 ReDim .Fld(.FldCnt_All - 1)       '項目情報
@@ -52,66 +52,66 @@ Partial Public Class PurchaseHistoryForm
                 .BlankCellValue = ""      'List不足分に対する初期値（valueTypeは見ない）
             End With
             'スプレッドフィールド情報
-            For n_iLoop As Integer = 0 To CInt(FieldId.TgyCustCd)
+            For n_iLoop As Integer = 0 To CInt(FieldId.TRADE_COST_FL)
                 With m_SpdInfo.Fld(n_iLoop)
                     .Initialize()
                     .Nm = CType(n_iLoop, FieldId).ToString
                     .IsDisp = True
                     .IsSkip = True
                     .CanEditAsNewRow = False
-                    ' Every FieldId from 0 to TgyCustCd needs a case here. A value without one
+                    ' Every FieldId from 0 to TRADE_COST_FL needs a case here. A value without one
                     ' aborts through Case Else and the function returns -255.
                     Select Case n_iLoop
-                        Case CInt(FieldId.partConst)
+                        Case CInt(FieldId.HTU_NO)
                             .Retu = 0                               '項番号
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.GyoNo)
+                        Case CInt(FieldId.HLINE_NO)
                             .Retu = 0                               '行-（仕入のみ）
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.ZeiKbn)
+                        Case CInt(FieldId.DENKU_RM)
                             .Retu = 1                               '税区分
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.CODE)
+                        Case CInt(FieldId.HIN_CD)
                             .Retu = 2                               'コード
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.BMN_CD)
+                        Case CInt(FieldId.HIN_NM1)
                             .Retu = 2                               '部門コード
                             .Dan = 1
-                            ' BMN_CD covers columns 2 and 3 in the lower row, under CODE (column
-                            ' 2) and Nm (column 3), because column 3 has no Dan 1 field of its
+                            ' HIN_NM1 covers columns 2 and 3 in the lower row, under HIN_CD (column
+                            ' 2) and KIKAKU (column 3), because column 3 has no Dan 1 field of its
                             ' own.
                             .ColSpan = 2                            '２行分表示
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.Nm)
+                        Case CInt(FieldId.KIKAKU)
                             .Retu = 3                               '科目名
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.HjiAitNm)
+                        Case CInt(FieldId.SOUKO_CD)
                             .Retu = 4                               '品名（取引先名）
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.HjiAitNm_FlSiiNoLbl)
+                        Case CInt(FieldId.SOUKO_RM)
                             .Retu = 4                               '品名（取引先名）
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.HjiAitNm_FlSiiNo)
+                        Case CInt(FieldId.LOT_NO)
                             .Retu = 5                               '品名（取引先名）-SiireNo
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.SuSiFa)
+                        Case CInt(FieldId.LOT_RENBAN)
                             .Retu = 5                               '数量（ＳＩ／ＦＡ）
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
@@ -119,112 +119,112 @@ Partial Public Class PurchaseHistoryForm
                             ' style, 0D for decimal styles, False for the check style and "" for
                             ' text.
                             .ValueAsNewRow = 0
-                        Case CInt(FieldId.ZeiRt)
+                        Case CInt(FieldId.SELL_BY_YMD)
                             .Retu = 6                               '税率
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.RepoCd)
+                        Case CInt(FieldId.G_TANKA_FL)
                             .Retu = 7                               '例：repoCode
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.UtiKin)
+                        Case CInt(FieldId.IRI_SUR)
                             .Retu = 8                               '内消費税額
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.RitSanJoGai)
+                        Case CInt(FieldId.CASE_SUR)
                             .Retu = 8                               '含データ区分
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.JunQt)
+                        Case CInt(FieldId.JUR)
                             .Retu = 9                               '純数量
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.TEKIYO)
+                        Case CInt(FieldId.JUR_TANI_NM)
                             .Retu = 10                               '摘要
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.JurRt)
+                        Case CInt(FieldId.SUR)
                             .Retu = 9                                '率
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.TEKIYO2)
+                        Case CInt(FieldId.TANI_NM)
                             .Retu = 10
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.TDUTang)
+                        Case CInt(FieldId.GAI_TANKA)
                             .Retu = 11                              'repoTanka
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_GAI_TANKA
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.TDUKin)
+                        Case CInt(FieldId.GAI_KIN)
                             .Retu = 11                              '単位
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_GAI_KIN
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.TANTANG)
+                        Case CInt(FieldId.HAIFU_TANKA)
                             .Retu = 12                              '税抜単価
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.GoKei)
+                        Case CInt(FieldId.TANKA)
                             .Retu = 12                              'Goukei
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.SuKin)
+                        Case CInt(FieldId.KIN)
                             .Retu = 13                              '内消費税率
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.TngTuKa)
+                        Case CInt(FieldId.BIKOU)
                             .Retu = 14                              '計上通貨単位
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.TngTuKaNm)
+                        Case CInt(FieldId.BIKOU2)
                             .Retu = 14                              '計上通貨単位
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.CySiRoCd)
+                        Case CInt(FieldId.JYU_NO)
                             .Retu = 15                              '国コード
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.CySiRoNm)
+                        Case CInt(FieldId.JLINE_NO)
                             .Retu = 15                              '国名称
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.KgSi)
+                        Case CInt(FieldId.CHECK_MK)
                             .Retu = 16                      '仮払消費税額相殺処理
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
-                        Case CInt(FieldId.TSU_NM)
+                        Case CInt(FieldId.KAZEI_RM)
                             .Retu = 16                              '通貨名称
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case CInt(FieldId.GaikaTanka)
+                        Case CInt(FieldId.HAIFUGO_KIN)
                             .Retu = 17                              '外貨単価
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.GaikaKin)
+                        Case CInt(FieldId.HAIFU_KIN)
                             .Retu = 17                              '外貨金額
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case CInt(FieldId.TgyCustCd)
+                        Case CInt(FieldId.TRADE_COST_FL)
                             .Retu = 18                              '担当者
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -236,7 +236,7 @@ Partial Public Class PurchaseHistoryForm
                             Exit Function
                     End Select
                     ' The displayed column count is the largest Retu + ColSpan over all fields;
-                    ' BMN_CD, for example, reaches 2 + 2 = 4. ColCnt_All tracks it here because no
+                    ' HIN_NM1, for example, reaches 2 + 2 = 4. ColCnt_All tracks it here because no
                     ' hidden field has been placed yet.
                     If (.Retu + .ColSpan) > m_SpdInfo.ColCnt_Dsp Then
                         m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan        '確定後の表示列数
@@ -248,9 +248,9 @@ Partial Public Class PurchaseHistoryForm
             ' Hidden fields start in the first column to the right of the displayed ones.
             Dim nRetu As Integer = m_SpdInfo.ColCnt_Dsp
             Dim nDan As Integer = -1
-            ' The range holds only HIDEZUM; any other field added to it must also be handled in
+            ' The range holds only Dummy; any other field added to it must also be handled in
             ' the If below, or the function fails.
-            For n_iLoop As Integer = CInt(FieldId.HIDEZUM) To CInt(FieldId.HIDEZUM)
+            For n_iLoop As Integer = CInt(FieldId.Dummy) To CInt(FieldId.Dummy)
                 nDan += 1
                 ' Hidden fields fill two rows per column, upper row first: the first two share
                 ' column nRetu, and a third would move to nRetu + 1 at Dan 0.
@@ -266,7 +266,7 @@ Partial Public Class PurchaseHistoryForm
                     .IsDisp = False                         'column非表示としているので、初期化において「非表示」は意味を持たない。
                     .IsSkip = True
                     .CanEditAsNewRow = False
-                    If n_iLoop = CInt(FieldId.HIDEZUM) Then   'セキュリティレベル
+                    If n_iLoop = CInt(FieldId.Dummy) Then   'セキュリティレベル
                         .CellStyleNm = C_STYLENAME_INTEGER
                         .ValueAsNewRow = 0
                     Else
@@ -275,7 +275,7 @@ Partial Public Class PurchaseHistoryForm
                                     "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
                         Exit Function
                     End If
-                    ' ColCnt_All ends one past the last hidden column; with only HIDEZUM this is
+                    ' ColCnt_All ends one past the last hidden column; with only Dummy this is
                     ' ColCnt_Dsp + 1.
                     If (.Retu + 1) > m_SpdInfo.ColCnt_All Then
                         m_SpdInfo.ColCnt_All = .Retu + 1
@@ -332,9 +332,9 @@ Partial Public Class PurchaseHistoryForm
             PO_ErrMsg = ""
 
             '規格タイトルの設定
-            With m_SpdInfo.Fld(CInt(FieldId.Nm))
+            With m_SpdInfo.Fld(CInt(FieldId.KIKAKU))
                 ' Header cells are addressed by the field's own Dan and Retu, so moving a field in
-                ' SetSpdInfo also moves the header text set here (for Nm, row 0 of column 3).
+                ' SetSpdInfo also moves the header text set here (for KIKAKU, row 0 of column 3).
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
             End With
 
@@ -342,14 +342,14 @@ Partial Public Class PurchaseHistoryForm
             '  使用しない場合、該当項目は表示しない
             If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
                 ' Both fields in column 4 (Dan 0 and Dan 1) are cleared, so SpdInitialize can hide
-                ' the whole column; HjiAitNm_FlSiiNo in column 5 stays. IsDisp only affects the
+                ' the whole column; LOT_NO in column 5 stays. IsDisp only affects the
                 ' grid if this runs before SpdInitialize reads it.
-                With m_SpdInfo.Fld(CInt(FieldId.HjiAitNm))
+                With m_SpdInfo.Fld(CInt(FieldId.SOUKO_CD))
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(CInt(FieldId.HjiAitNm_FlSiiNoLbl))
+                With m_SpdInfo.Fld(CInt(FieldId.SOUKO_RM))
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -359,14 +359,14 @@ Partial Public Class PurchaseHistoryForm
             '入数・ケース管理
             '  使用しない場合、該当項目は表示しない
             If gunyUSE_IRISU_CASE <> genmKyokaKbn.Ari Then
-                ' UtiKin and RitSanJoGai are the two fields in column 8, so clearing both lets
+                ' IRI_SUR and CASE_SUR are the two fields in column 8, so clearing both lets
                 ' SpdInitialize hide that column entirely.
-                With m_SpdInfo.Fld(CInt(FieldId.UtiKin))
+                With m_SpdInfo.Fld(CInt(FieldId.IRI_SUR))
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(CInt(FieldId.RitSanJoGai))
+                With m_SpdInfo.Fld(CInt(FieldId.CASE_SUR))
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -485,8 +485,8 @@ Partial Public Class PurchaseHistoryForm
                 End If
             Next
 
-            With m_SpdInfo.Fld(CInt(FieldId.TDUTang))
-                ' Hiding the column of TDUTang (column 11) also hides TDUKin, which sits below it
+            With m_SpdInfo.Fld(CInt(FieldId.GAI_TANKA))
+                ' Hiding the column of GAI_TANKA (column 11) also hides GAI_KIN, which sits below it
                 ' in Dan 1 of the same column.
                 spd1_Main.Columns(.Retu).Visible = bShow
             End With
@@ -552,7 +552,7 @@ Partial Public Class PurchaseHistoryForm
                 .Rows(-1).Resizable = False                         '行のサイズ変更を不可にする
                 .ColumnHeader.Rows(-1).Resizable = False            '行のサイズ変更を不可にする
                 ' The column count includes the hidden field columns to the right of ColCnt_Dsp;
-                ' the next line hides them, for example the column that holds HIDEZUM.
+                ' the next line hides them, for example the column that holds Dummy.
                 .ColumnCount = m_SpdInfo.ColCnt_All                 '列数
                 .Columns(m_SpdInfo.ColCnt_Dsp, m_SpdInfo.ColCnt_All - 1).Visible = False    '非表示の列
             End With
@@ -562,17 +562,17 @@ Partial Public Class PurchaseHistoryForm
             Dim nLoop As Integer, nFld As Integer
 
             ' There is one flag per displayed column, 0 to ColCnt_Dsp - 1. The loop below covers
-            ' only fields up to TgyCustCd, so the hidden field columns never index past the array.
+            ' only fields up to TRADE_COST_FL, so the hidden field columns never index past the array.
             ReDim bNeedToShow(m_SpdInfo.ColCnt_Dsp - 1)
 
             For nLoop = 0 To bNeedToShow.Length - 1
                 bNeedToShow(nLoop) = False
             Next nLoop
 
-            For nFld = 0 To CInt(FieldId.TgyCustCd)
+            For nFld = 0 To CInt(FieldId.TRADE_COST_FL)
                 With m_SpdInfo.Fld(nFld)
                     If .IsDisp = True Then
-                        ' A field marks every column it spans; BMN_CD marks columns 2 and 3. A
+                        ' A field marks every column it spans; HIN_NM1 marks columns 2 and 3. A
                         ' ColSpan of 0 marks no column.
                         For nLoop = .Retu To .Retu + .ColSpan - 1
                             bNeedToShow(nLoop) = True
@@ -583,7 +583,7 @@ Partial Public Class PurchaseHistoryForm
 
             ' Columns are only ever hidden here, never set visible. A column is hidden only when
             ' no displayed field in either row touches it; for example, column 4 hides once both
-            ' HjiAitNm and HjiAitNm_FlSiiNoLbl have IsDisp False.
+            ' SOUKO_CD and SOUKO_RM have IsDisp False.
             For nLoop = 0 To bNeedToShow.Length - 1
                 If bNeedToShow(nLoop) = False Then           '項目に対応していない列は非表示
                     spd1_Main.Columns(nLoop).Visible = False
@@ -701,10 +701,10 @@ Partial Public Class PurchaseHistoryForm
                         lblSirDenNo_Title.Visible = False
                         lblSirDenNo.Visible = False
                     End If
-                    ' 1000000000 - 1 is 999999999. For this slip number the header cell of SuKin
+                    ' 1000000000 - 1 is 999999999. For this slip number the header cell of KIN
                     ' (column 13, row 1) reads 消費税額 and both sum rows are hidden.
                     If (m_Rireki(m_nRirekiPos).DEN_NO = 1000000000 - 1) Then   '貼付明細用伝票番号
-                        With m_SpdInfo.Fld(CInt(FieldId.SuKin))
+                        With m_SpdInfo.Fld(CInt(FieldId.KIN))
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "消費税額"
                         End With
                         lblInpKinSum_Title.Visible = False
@@ -712,7 +712,7 @@ Partial Public Class PurchaseHistoryForm
                         lblZeiSum_Title.Visible = False
                         lblZeiSum.Visible = False
                     Else
-                        With m_SpdInfo.Fld(CInt(FieldId.SuKin))
+                        With m_SpdInfo.Fld(CInt(FieldId.KIN))
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "仕入金額"
                         End With
                         lblInpKinSum_Title.Visible = True
@@ -761,7 +761,7 @@ Partial Public Class PurchaseHistoryForm
                         lblSirDenNo.Visible = False
                     End If
                     If (m_Rireki(m_nRirekiPos).DEN_NO = 1000000000 - 1) Then '貼付明細用伝票番号
-                        With m_SpdInfo.Fld(CInt(FieldId.SuKin))
+                        With m_SpdInfo.Fld(CInt(FieldId.KIN))
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "消費税額"
                         End With
                         lblInpKinSum_Title.Visible = False
@@ -769,7 +769,7 @@ Partial Public Class PurchaseHistoryForm
                         lblZeiSum_Title.Visible = False
                         lblZeiSum.Visible = False
                     Else
-                        With m_SpdInfo.Fld(CInt(FieldId.SuKin))
+                        With m_SpdInfo.Fld(CInt(FieldId.KIN))
                             spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "仕入金額"
                         End With
                         lblInpKinSum_Title.Visible = True

@@ -241,7 +241,7 @@ Partial Class CompanyEditForm
         Me.txtKozaCd.orgNeedKeyDownSansyo = True
         Me.txtKozaCd.orgNeedValidCheck = True
         Me.txtKozaCd.orgNeedZaikoYou = False
-        Me.txtKozaCd.orgSiyoFlg = FK02.SiyoKubun.SiyoAll
+        Me.txtKozaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtKozaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Koza
         Me.txtKozaCd.Size = New System.Drawing.Size(80, 19)
         Me.txtKozaCd.TabIndex = 11

@@ -123,7 +123,7 @@ Public Class CompanyEditForm
             SetShortcuts(Me, GcShortcut1, {NameOf(txtCd)}, True)
 
             'INIファイルより前回起動時のフォーム状態を取得
-            Dim intIni_WinState As Integer = IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", BefoIniJyotai)
+            Dim intIni_WinState As Integer = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", BefoIniJyotai)
             If intIni_WinState = 0 And BefoIniJyotai <> "" Then
                 ' CStr on an enum gives its number text, which matches how FormClosing writes
                 ' it: CStr(CInt(WindowState)). A saved Minimized state is ignored, and the
@@ -135,19 +135,19 @@ Public Class CompanyEditForm
                 ElseIf BefoIniJyotai <> CStr(FormWindowState.Minimized) Then
 
                     'INIファイルよりフォームサイズを取得し設定する
-                    If IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
                         ' A non-numeric value in the INI throws here. The Catch then switches
                         ' to InitErr, which hides pnl1 and turns off F5 to F11.
                         Me.Width = CInt(BefoIniJyotai)
                     End If
-                    If IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
                         Me.Height = CInt(BefoIniJyotai)
                     End If
 
-                    If IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
                         Me.Top = CInt(BefoIniJyotai)
                     End If
-                    If IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", BefoIniJyotai) = 0 And BefoIniJyotai <> "" Then
                         Me.Left = CInt(BefoIniJyotai)
                     End If
 
@@ -199,11 +199,11 @@ Public Class CompanyEditForm
         FK01_WriteOpeLog("終了", "")
 
         'INIファイル書き込み
-        Call IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
-        Call IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
-        Call IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
-        Call IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
-        Call IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CStr(Me.Width))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CStr(Me.Height))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CStr(Me.Top))
+        Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CStr(Me.Left))
 
     End Sub
 
@@ -762,9 +762,9 @@ Public Class CompanyEditForm
                 txtCd.ReadOnly = True
                 ' Values are trimmed here and again in KousinKaisya, so a field that is loaded
                 ' and saved unchanged is written back trimmed.
-                txtNm.Text = Trim(soukai.NM)
-                txtRm.Text = Trim(soukai.RM)
-                txtKm.Text = Trim(soukai.KM)
+                txtNm.Text = Trim(soukai.Name)
+                txtRm.Text = Trim(soukai.ShortName)
+                txtKm.Text = Trim(soukai.Kana)
                 txtPostNo.Text = Trim(soukai.POST_NO)
                 txtAdr1.Text = Trim(soukai.ADR1)
                 txtAdr2.Text = Trim(soukai.ADR2)
@@ -956,10 +956,10 @@ Public Class CompanyEditForm
                 typData.KousinSiji = MstDef.defKousin.Upd
             End If
             ' The code is written untrimmed, unlike the other fields.
-            typData.CD = txtCd.Text
-            typData.NM = Trim(txtNm.Text)
-            typData.RM = Trim(txtRm.Text)
-            typData.KM = Trim(txtKm.Text)
+            typData.Code = txtCd.Text
+            typData.Name = Trim(txtNm.Text)
+            typData.ShortName = Trim(txtRm.Text)
+            typData.Kana = Trim(txtKm.Text)
             typData.POST_NO = Trim(txtPostNo.Text)
             typData.ADR1 = Trim(txtAdr1.Text)
             typData.ADR2 = Trim(txtAdr2.Text)
@@ -1025,7 +1025,7 @@ Public Class CompanyEditForm
             If PI_WriteData.Count = 0 Then Return 0
 
             'トランザクションの開始
-            If m_clsKaisya.m_Com01.BeginTrans() <> 0 Then
+            If m_clsKaisya.Database.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Function
             End If
@@ -1038,7 +1038,7 @@ Public Class CompanyEditForm
                 ' back.
                 Select Case typData.KousinSiji
                     Case MstDef.defKousin.Del
-                        ret = m_clsKaisya.FncDelete(typData.CD, False, PO_ErrMsg)
+                        ret = m_clsKaisya.FncDelete(typData.Code, False, PO_ErrMsg)
                         If ret <> 0 Then
                             Exit Function
                         End If
@@ -1064,7 +1064,7 @@ Public Class CompanyEditForm
             End If
 
             '終了
-            m_clsKaisya.m_Com01.Commit()
+            m_clsKaisya.Database.Commit()
             blnTrans = False
             Return 0
 
@@ -1078,7 +1078,7 @@ Public Class CompanyEditForm
             ' rollback runs. Every Exit Function leaves the preset -255, so any failure after
             ' BeginTrans rolls back.
             If KaisyaWriteList <> 0 And blnTrans = True Then
-                m_clsKaisya.m_Com01.RollBack()
+                m_clsKaisya.Database.RollBack()
                 blnTrans = False
             End If
         End Try

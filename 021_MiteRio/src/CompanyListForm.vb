@@ -71,8 +71,8 @@ Public Class CompanyListForm
                 ' Load.
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 For i As Integer = 0 To p_lstKaisya.Count - 1
-                    .Cells(i, 0).Text = p_lstKaisya.Item(i).CD
-                    .Cells(i, 1).Text = p_lstKaisya.Item(i).NM
+                    .Cells(i, 0).Text = p_lstKaisya.Item(i).Code
+                    .Cells(i, 1).Text = p_lstKaisya.Item(i).Name
                 Next
             End With
 

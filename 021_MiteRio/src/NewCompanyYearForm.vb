@@ -132,8 +132,8 @@ Public Class NewCompanyYearForm
                 Me.ActiveControl = txtSetlYmd
                 MessageBox.Show("決算年月日を指定してください", MDL_M02_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Sub
-            ElseIf Right(txtSetlYmd.Text, 2) = "28" Or Right(txtSetlYmd.Text, 2) = "29" Or Right(txtSetlYmd.Text, 2) = "30" Then
-                If Right(Com06_DDto99(txtSetlYmd.Text), 2) <> "99" Then
+            ElseIf Strings.Right(txtSetlYmd.Text, 2) = "28" Or Strings.Right(txtSetlYmd.Text, 2) = "29" Or Strings.Right(txtSetlYmd.Text, 2) = "30" Then
+                If Strings.Right(Com06_DDto99(txtSetlYmd.Text), 2) <> "99" Then
                     Me.ActiveControl = txtSetlYmd
                     MessageBox.Show("決算年月日には1～27日、または月末日を指定してください", MDL_M02_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Exit Sub

@@ -54,10 +54,6 @@ Partial Public Class DepositTransferForm
     End Structure
 #End Region
 
-#Region "Constants"
-    Private Const C_SEQSUI_EXENAME As String = "FkHb_LU14.exe"
-
-#End Region
 
 #Region "Variables"
     ' 権限区分

@@ -75,7 +75,7 @@ Partial Public Class DepositTransferForm
     ''' <summary>
     ''' Declared without a size, so it stays Nothing until assigned; any reader must allow for that.
     ''' </summary>
-    Private _taxes() As TaxInfo
+    Private _taxes() As MDL_FK14.gtypFK14Kazei
 
 #End Region
 

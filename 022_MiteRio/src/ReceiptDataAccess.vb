@@ -3,6 +3,8 @@ Imports System.Text
 
 Public Class ReceiptDataAccess
     Private Const C_CLASS_NAME As String = "CLS_D71_Nyk"
+    Private Const C_NOUPDATE_EXCLUSIVE As Integer = -100      '他端末で更新済み（カウンタ不一致）
+    Private Const C_SEIQ_KAKUTEI_START_SIME As Integer = -200 '請求確定済みの締日
 
     Private m_Com01 As Com01
 
@@ -1897,7 +1899,7 @@ Public Class ReceiptDataAccess
             If PI_LogKbn = FKDef.genmLogKbn.Delete AndAlso FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '[FLG]0:未､1:赤済-->2:赤黒伝票
                 SQL.AppendLine(" (CASE NH.TENSO_FL ")
-                SQL.AppendLine("   WHEN " & FKDef.genmTensoFl.AkaSumi & " THEN " & FKDef.genmTensoFl.AkakuroDen & " ")
+                SQL.AppendLine("   WHEN " & FKDef.genmTensoFl.Sumi & " THEN " & FKDef.genmTensoFl.Henko & " ")
                 SQL.AppendLine("   ELSE NH.TENSO_FL ")
                 SQL.AppendLine("  END) AS TENSO_FL, ")
             Else
@@ -2690,7 +2692,7 @@ Public Class ReceiptDataAccess
             sql.AppendLine(" D12.MEI_SEQ, ")
             sql.AppendLine(" " & PI_NykDataNo & " AS NYUKN_DATA_NO, ")
             sql.AppendLine(" (CASE C06.ZEIDEN_FL ")
-            sql.AppendLine("   WHEN " & FKDef.genmZeidenFl.Ari & " THEN D12.IKKATUZEI ")
+            sql.AppendLine("   WHEN " & FKDef.genmZeidenFl.ZeiLine & " THEN D12.IKKATUZEI ")
             sql.AppendLine("   ELSE D12.KIN ")
             sql.AppendLine("  END) AS KESI_KIN, ")
             sql.AppendLine(" '" & PI_MntYmd & "' AS TRK_YMD, ")
@@ -2704,10 +2706,10 @@ Public Class ReceiptDataAccess
             sql.AppendLine("   D12.DENKU_CD = C06.DENKU_CD) ")
             sql.AppendLine("WHERE ")
             sql.AppendLine(" D12.DATA_NO = " & PI_UriDataNo & " AND ")
-            sql.AppendLine(" C06.GENKAKE_FL = " & CInt(FKDef.genmGenkakeFl.Genkin) & " AND ")
+            sql.AppendLine(" C06.GENKAKE_FL = " & CInt(FKDef.genmGenKakeFl.Cash) & " AND ")
             sql.AppendLine(" NOT( ")
-            sql.AppendLine("     (C06.ZEIDEN_FL = " & FKDef.genmZeidenFl.Ari & " AND D12.IKKATUZEI = 0) OR ")
-            sql.AppendLine("     (C06.ZEIDEN_FL <> " & FKDef.genmZeidenFl.Ari & " AND D12.KIN = 0) ")
+            sql.AppendLine("     (C06.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & " AND D12.IKKATUZEI = 0) OR ")
+            sql.AppendLine("     (C06.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND D12.KIN = 0) ")
             sql.AppendLine("    ) AND ")
             sql.AppendLine(" D12.KAISYA_CD = '" & PI_KaisyaCd & "' ")
 

@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports Spds = SpdComm
+Imports Spds = MiteRio.SpdComm
 
 Partial Public Class LotTraceForm
     Inherits FRM_COM01_001

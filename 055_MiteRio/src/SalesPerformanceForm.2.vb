@@ -192,7 +192,7 @@ Partial Public Class SalesPerformanceForm
             CtlDef.SetShortcuts(Me, GcShortcut1, Nothing, True)
 
             '画面項目の制御を行う
-            intRet = Me.SubChangeMode(MyMode.Init)
+            Me.SubChangeMode(MyMode.Init)
 
 
         Catch ex As Exception

@@ -562,7 +562,7 @@ Partial Public Class SalesPerformanceForm
             Next
 
             '契約別で契約総枚数を表示する場合、行ビュー枚数を変更する
-            If m_Joken.Tyohyo > SalesSummaryReport.ReportType.NK_factory_tyumon AndAlso m_Joken.KaiSheet = True Then
+            If m_Joken.Tyohyo > SalesSummaryReport.ReportType.Tanto AndAlso m_Joken.KaiSheet = True Then
                 With SpreadView.Sheets(SpreadView.Sheets.Count - 1)
                     '枚数行数分数量行と金額行の4行を下部固定にする
                     .FrozenTrailingRowCount = 4

@@ -319,7 +319,7 @@ Partial Public Class SalesPerformanceForm
 
             ' Exports the on-screen grid, not the VB-Report template. strFrom supplies the header
             ' lines that describe the selection.
-            ExcelExporter.SetExceDirectOut(Me, "売上実績表", SpreadView, strFrom, strTmpMsg)
+            Com08.SetExceDirectOut(Me, "売上実績表", SpreadView, strFrom, strTmpMsg)
 
 
         Catch ex As Exception
@@ -407,10 +407,10 @@ Partial Public Class SalesPerformanceForm
             ' and m_xlsOutRowCount both advance by this amount.
             m_Design_Rows = 2   'データ2行間隔
 
-            ' Up to Syukei4 the report uses sheet 1 with one code/name pair. Above it, KaiSheet
+            ' Up to Tanto (集計4) the report uses sheet 1 with one code/name pair. Above it, KaiSheet
             ' chooses sheet 1, filled from SYUKEI_2, or sheet 2, which prints both levels. The
             ' sheet also fixes the page length used for page breaks.
-            If m_Joken.Tyohyo <= ClsCmb.Tyohyo.Syukei4 Then
+            If m_Joken.Tyohyo <= SalesSummaryReport.ReportType.Tanto Then
                 m_Design_ShtNm = C_XLS_SHEET_NM_1
                 m_Design_PageRow = C_DSN_PAGEROW_1
             Else
@@ -456,7 +456,7 @@ Partial Public Class SalesPerformanceForm
 
                     If m_Design_ShtNm = C_XLS_SHEET_NM_1 Then
                         '何か単独シートがあればこちらに
-                        If m_Joken.Tyohyo <= ClsCmb.Tyohyo.Syukei4 Then
+                        If m_Joken.Tyohyo <= SalesSummaryReport.ReportType.Tanto Then
                             ' CStr and CDec throw on DBNull, so every code, name and amount column
                             ' read here must hold a value.
                             XR.Cell("**コード1", 0, intCurRow).Value = CStr(dsRow("SYUKEI_1"))

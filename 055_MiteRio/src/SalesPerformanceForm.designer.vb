@@ -550,7 +550,7 @@ Partial Class SalesPerformanceForm
         Me.txtTitleCdTo2.orgNeedKeyDownSansyo = True
         Me.txtTitleCdTo2.orgNeedValidCheck = True
         Me.txtTitleCdTo2.orgNeedZaikoYou = False
-        Me.txtTitleCdTo2.orgSiyoFlg = UsageCodeLookup.UsageKind.SiyoAll
+        Me.txtTitleCdTo2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTitleCdTo2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTitleCdTo2.Size = New System.Drawing.Size(126, 19)
         Me.txtTitleCdTo2.TabIndex = 11
@@ -640,7 +640,7 @@ Partial Class SalesPerformanceForm
         Me.txtTitleCdFr2.orgNeedKeyDownSansyo = True
         Me.txtTitleCdFr2.orgNeedValidCheck = True
         Me.txtTitleCdFr2.orgNeedZaikoYou = False
-        Me.txtTitleCdFr2.orgSiyoFlg = UsageCodeLookup.UsageKind.SiyoAll
+        Me.txtTitleCdFr2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTitleCdFr2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTitleCdFr2.Size = New System.Drawing.Size(126, 19)
         Me.txtTitleCdFr2.TabIndex = C_DSN_START_ROW
@@ -686,7 +686,7 @@ Partial Class SalesPerformanceForm
         Me.txtTitleCdFr.orgNeedKeyDownSansyo = True
         Me.txtTitleCdFr.orgNeedValidCheck = True
         Me.txtTitleCdFr.orgNeedZaikoYou = False
-        Me.txtTitleCdFr.orgSiyoFlg = UsageCodeLookup.UsageKind.SiyoAll
+        Me.txtTitleCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTitleCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTitleCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtTitleCdFr.TabIndex = 8
@@ -733,7 +733,7 @@ Partial Class SalesPerformanceForm
         Me.txtTitleCdTo.orgNeedKeyDownSansyo = True
         Me.txtTitleCdTo.orgNeedValidCheck = True
         Me.txtTitleCdTo.orgNeedZaikoYou = False
-        Me.txtTitleCdTo.orgSiyoFlg = UsageCodeLookup.UsageKind.SiyoAll
+        Me.txtTitleCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTitleCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTitleCdTo.Size = New System.Drawing.Size(126, 19)
         Me.txtTitleCdTo.TabIndex = 9

@@ -34,6 +34,11 @@ Public Module Com01Def
         ''' <summary>フォーム側で接続してる時</summary>
         Self = 2
     End Enum
+    ''' <summary>在庫計上基準(C15_UNYO ZAIKO_KJN)</summary>
+    Public Enum enmZaikoKhn
+        ''' <summary>有姿(伝票日付)</summary>
+        YUSI = 0
+    End Enum
     ''' <summary>SQLサーバートランザクションタイムアウト時間</summary>
     Public C_cnnTimeout As Integer = 180
     ''' <summary>SQLサーバーコマンドタイムアウト時間</summary>

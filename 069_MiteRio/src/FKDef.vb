@@ -1694,10 +1694,11 @@ Public Module FKDef
     End Enum
 
     ''' <summary>
-    ''' Values are 1, 3 and 4 with no 2, and there is no 0. A new member must not take a number
-    ''' already in use, and an unset value matches nothing.
+    ''' Values are 1, 3 and 4 with no 2; Cur (0) marks the current data, which is no log row. A new
+    ''' member must not take a number already in use.
     ''' </summary>
     Public Enum genmLogKbn As Integer
+        Cur = 0
         Insert = 1
         Update = 3
         Delete = 4

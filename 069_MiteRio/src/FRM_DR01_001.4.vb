@@ -191,7 +191,7 @@ If_Err:
 				.ColCnt_Dsp = 0	'列数（表示してる項目数と一致している場合ColCnt_All変数を同じ値にしても良い）
 				.ColCnt_All = 0	'列数（結合などを行わず表示されている項目のみで計算している場合、ColCnt_Dsp変数と同じ値にしても良い）
 				' Fld is indexed by fldId values. The first loop expects the displayed members to
-				' be 0 to FldCnt_Dsp - 1, and HDN_EDIT to fall within FldCnt_All.
+				' be 0 to FldCnt_Dsp - 1, and Dummy to fall within FldCnt_All.
 				.FldCnt_Dsp = 28	'データフィールド数（表示分）
 				.FldCnt_All = 29	'データフィールド数（非表示も含む）
 				' Zero-based array of FldCnt_All entries, 29 here.
@@ -215,28 +215,28 @@ If_Err:
 					.IsSkip = True
 					.CanEditAsNewRow = False
 					Select Case intI
-						Case fldId.SEQ
+						Case fldId.LOSS_FL
 							.Retu = 0
 							.Dan = 0
 							.RowSpan = 2
 							.CellStyleNm = C_STYLENAME_CHK
 							.ValueAsNewRow = False
-						Case fldId.DATA_SEQ
+						Case fldId.DENKU_RM
 							.Retu = 1
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.VERSION_SEQ
+						Case fldId.JYU_SUMI_FL
 							.Retu = 1
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_CHK
 							.ValueAsNewRow = False
-						Case fldId.UPD_DATE
+						Case fldId.HIN_CD
 							.Retu = 2
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.UPD_TIME
+						Case fldId.HIN_NM1
 							.Retu = 2
 							.Dan = 1
 							.ColSpan = 2
@@ -247,115 +247,115 @@ If_Err:
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.DSP_KEY
+						Case fldId.G_TANKA_FL
 							.Retu = 4
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.DSP_ID
+						Case fldId.TANKA_FL
 							.Retu = 4
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = 0
-						Case fldId.SU_HACYU_IRISU
+						Case fldId.IRI_SUR
 							.Retu = 5
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_KIN
 							.ValueAsNewRow = 0D
-						Case fldId.SU_HACYU_CASE
+						Case fldId.CASE_SUR
 							.Retu = 5
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_KIN
 							.ValueAsNewRow = 0D
-						Case fldId.NEBIKI_SUM
+						Case fldId.JUR
 							.Retu = 6
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_JUR
 							.ValueAsNewRow = 0D
-						Case fldId.NEBIKI_SUM_TAX
+						Case fldId.JUR_TANI_NM
 							.Retu = 7
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.NEBIKI_GAKU
+						Case fldId.SUR
 							.Retu = 6
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_SUR
 							.ValueAsNewRow = 0D
-						Case fldId.NEBIKI_GAKU_TAX
+						Case fldId.TANI_NM
 							.Retu = 7
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.URI_TANKA
+						Case fldId.GAI_TANKA
 							.Retu = 8
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_GAI_TANKA
 							.ValueAsNewRow = 0D
-						Case fldId.URI_KIN
+						Case fldId.GAI_KIN
 							.Retu = 8
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_GAI_KIN
 							.ValueAsNewRow = 0D
-						Case fldId.GOKEI_SUM
+						Case fldId.GENTANKA
 							.Retu = 9
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TANKA
 							.ValueAsNewRow = 0D
-						Case fldId.TOTAL_KIN
+						Case fldId.GEN_ZEIOFF
 							.Retu = 10
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_KIN
 							.ValueAsNewRow = 0D
-						Case fldId.RYOKIN_SUM
+						Case fldId.TANKA
 							.Retu = 9
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_TANKA
 							.ValueAsNewRow = 0D
-						Case fldId.RYOKIN_KIN
+						Case fldId.KIN
 							.Retu = 10
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_KIN
 							.ValueAsNewRow = 0D
-						Case fldId.BIKO1
+						Case fldId.BIKOU
 							.Retu = 11
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
 							.CanEditAsNewRow = True
-						Case fldId.BIKO2
+						Case fldId.BIKOU2
 							.Retu = 11
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
 							.CanEditAsNewRow = True
-						Case fldId.DELETE_FL
+						Case fldId.CHECK_MK
 							.Retu = 12
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_CHK
 							.ValueAsNewRow = False
 							.CanEditAsNewRow = True
-						Case fldId.DATE_UPD_USER
+						Case fldId.KAZEI_RM
 							.Retu = 12
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.DATE_UPD_DATE
+						Case fldId.SIRSK_CD
 							.Retu = 13
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.DATE_UPD_TIME
+						Case fldId.SIRSK_RM
 							.Retu = 13
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.SOUKO
+						Case fldId.SOUKO_CD
 							.Retu = 14
 							.Dan = 0
 							.CellStyleNm = C_STYLENAME_TEXT
 							.ValueAsNewRow = ""
-						Case fldId.HIMORTI
+						Case fldId.SOUKO_RM
 							.Retu = 14
 							.Dan = 1
 							.CellStyleNm = C_STYLENAME_TEXT
@@ -369,7 +369,7 @@ If_Err:
 					End Select
 
 					' ColCnt_Dsp ends as the furthest Retu + ColSpan over all displayed fields.
-					' UPD_TIME at Retu 2 with ColSpan 2 needs at least 4 columns, for example.
+					' HIN_NM1 at Retu 2 with ColSpan 2 needs at least 4 columns, for example.
 					If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
 						m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
 						m_SpdInfo.ColCnt_All = .Retu + .ColSpan
@@ -377,12 +377,12 @@ If_Err:
 				End With
 			Next
 			' Hidden fields go to the right of the displayed columns, two per column (Dan 0, then
-			' 1). With only HDN_EDIT it lands in column ColCnt_Dsp, row 0, so ColCnt_All becomes
+			' 1). With only Dummy it lands in column ColCnt_Dsp, row 0, so ColCnt_All becomes
 			' ColCnt_Dsp + 1.
 			Dim intCol, intDan As Integer
 			intCol = m_SpdInfo.ColCnt_Dsp
 			intDan = -1
-			For intI As Integer = fldId.HDN_EDIT To fldId.HDN_EDIT
+			For intI As Integer = fldId.Dummy To fldId.Dummy
 				intDan += 1
 				If intDan > 1 Then
 					intDan = 0
@@ -397,7 +397,7 @@ If_Err:
 					.IsSkip = True
 					.CanEditAsNewRow = False
 					Select Case intI
-						Case fldId.HDN_EDIT
+						Case fldId.Dummy
 							.CellStyleNm = C_STYLENAME_INTEGER
 							.ValueAsNewRow = 0
 						Case Else
@@ -501,30 +501,30 @@ If_Err:
 				' SetSpdInfo having run and the column count being set.
 				spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
 			End With
-			' SOUKO and HIMORTI share column 14, and URI_TANKA and URI_KIN share column 8.
+			' SOUKO_CD and SOUKO_RM share column 14, and GAI_TANKA and GAI_KIN share column 8.
 			' SpdInitialize hides a column only when every field in it has IsDisp False, and only
 			' if this has run before it; otherwise the headers are just blanked.
 			If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
-				With m_SpdInfo.Fld(fldId.SOUKO)
+				With m_SpdInfo.Fld(fldId.SOUKO_CD)
 					.IsYuko = False
 					.IsDisp = False
 					spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
 				End With
-				With m_SpdInfo.Fld(fldId.HIMORTI)
+				With m_SpdInfo.Fld(fldId.SOUKO_RM)
 					.IsYuko = False
 					.IsDisp = False
 					spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
 				End With
 			End If
 
-			' SU_HACYU_IRISU and SU_HACYU_CASE share column 5, so both are turned off together.
+			' IRI_SUR and CASE_SUR share column 5, so both are turned off together.
 			If FK01.gunyUSE_IRISU_CASE <> FKDef.genmKyokaKbn.Ari Then
-				With m_SpdInfo.Fld(fldId.SU_HACYU_IRISU)
+				With m_SpdInfo.Fld(fldId.IRI_SUR)
 					.IsYuko = False
 					.IsDisp = False
 					spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
 				End With
-				With m_SpdInfo.Fld(fldId.SU_HACYU_CASE)
+				With m_SpdInfo.Fld(fldId.CASE_SUR)
 					.IsYuko = False
 					.IsDisp = False
 					spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -647,8 +647,8 @@ If_Err:
 				End If
 			Next
 
-			' Hiding the column of URI_TANKA also hides URI_KIN, which has the same Retu.
-			With m_SpdInfo.Fld(fldId.URI_TANKA)
+			' Hiding the column of GAI_TANKA also hides GAI_KIN, which has the same Retu.
+			With m_SpdInfo.Fld(fldId.GAI_TANKA)
 				With spd1_Main.Columns(.Retu)
 					.Visible = blnIsVisible
 				End With
@@ -746,8 +746,8 @@ If_Err:
 			For intJ As Integer = 0 To blnColIsDisp.Length - 1
 				blnColIsDisp(intJ) = False
 			Next
-			' Stops before HDN_EDIT. Fields from there on sit in the columns already hidden above.
-			For intI As Integer = 0 To fldId.HDN_EDIT - 1
+			' Stops before Dummy. Fields from there on sit in the columns already hidden above.
+			For intI As Integer = 0 To fldId.Dummy - 1
 				With m_SpdInfo.Fld(intI)
 					If .IsDisp = True Then
 						For intJ As Integer = .Retu To .Retu + .ColSpan - 1
@@ -757,7 +757,7 @@ If_Err:
 				End With
 			Next
 			' A column is hidden only when no displayed field in either row covers it. A field
-			' covering a column through ColSpan, such as UPD_TIME over column 3, keeps that column
+			' covering a column through ColSpan, such as HIN_NM1 over column 3, keeps that column
 			' visible.
 			For intI As Integer = 0 To blnColIsDisp.Length - 1
 				If blnColIsDisp(intI) = False Then

@@ -239,9 +239,9 @@ Partial Public Class FRM_DR01_001
 
             With m_Rireki(0)
                 lblDenYmd.Text = Com06.ToYMDFormat(.DEN_YMD, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
-                ' Any state other than Sit or KariMitumori checks the Mit radio button.
+                ' Any state other than Sittyu or KariMitumori checks the Mit radio button.
                 Select Case .MIT_STATE
-                    Case FKDef.genmMitState.Sit
+                    Case FKDef.genmMitState.Sittyu
                         radMitState_Sit.Checked = True
                     Case FKDef.genmMitState.KariMitumori
                         radMitState_KariMit.Checked = True
@@ -498,11 +498,11 @@ Partial Public Class FRM_DR01_001
                 Exit Try
             End If
 
-            ' When there are two or more entries and the last is flagged Ins, it is compared with
+            ' When there are two or more entries and the last is flagged Insert, it is compared with
             ' the one before it. A result of 0 (identical) drops it, 50 keeps it, and any other
             ' result aborts.
             If m_Rireki.Count > 1 Then
-                If m_Rireki(m_Rireki.Count - 1).LOG_FL = FKDef.genmLogKbn.Ins Then
+                If m_Rireki(m_Rireki.Count - 1).LOG_FL = FKDef.genmLogKbn.Insert Then
                     'データが1件なら何も起こらない
                     '1件目は常に何もないはずなので比較しない
                     '比較一致なら、今回をカット、変更箇所があれば残す

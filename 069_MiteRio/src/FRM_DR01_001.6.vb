@@ -115,10 +115,10 @@ Partial Public Class FRM_DR01_001
 
                         Case Else
 
-                            ' Amounts are counted only for LOSS_FL = Sonzai. Because this comes
+                            ' Amounts are counted only for LOSS_FL = NotSittyu. Because this comes
                             ' first, such a line in the discount range adds to KIN_Sum, not
                             ' NEBIKI_Sum.
-                            If uBd.LOSS_FL = FKDef.genmLossKbn.Sonzai Then
+                            If uBd.LOSS_FL = FKDef.genmMitLossFl.NotSittyu Then
                                 'ロス区分：存在の場合
                                 P_OneHd.ZEIOFF_Sum += uBd.ZEIOFF        '税抜のみを b明細合計へ加算
                                 ' Every sum uses +=, so P_OneHd must arrive with zero totals.
@@ -422,9 +422,9 @@ ExitRoutine:
 
                         Case Else
 
-                            ' With this test first, a Sonzai line in the discount range counts as
+                            ' With this test first, a NotSittyu line in the discount range counts as
                             ' sales, not discount.
-                            If uBd.LOSS_FL = FKDef.genmLossKbn.Sonzai Then
+                            If uBd.LOSS_FL = FKDef.genmMitLossFl.NotSittyu Then
                                 'ロス区分：存在の場合
                                 P_OneHd.ZEIOFF_Sum += uBd.ZEIOFF        '税抜のみを b明細合計へ加算
                                 ' Totals accumulate into the caller's header and are never reset

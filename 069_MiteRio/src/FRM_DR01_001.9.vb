@@ -26,10 +26,10 @@ Partial Public Class FRM_DR01_001
                 SetZeiKbnText(.TAX_PROC_FL)
                 Me.lblDenYmd.Text = ToYMDFormat(.DEN_YMD, FORMAT_DATE_TYPE.SLASH_YMD)
 
-                ' Any state other than Sitty or KariMitumori falls through to the Mit radio
+                ' Any state other than Sittyu or KariMitumori falls through to the Mit radio
                 ' button.
                 Select Case .MIT_STATE
-                    Case FKDef.genmMitState.Sitty
+                    Case FKDef.genmMitState.Sittyu
                         Me.radMitState_Sit.Checked = True
                     Case FKDef.genmMitState.KariMitumori
                         Me.radMitState_KariMit.Checked = True
@@ -169,8 +169,8 @@ Partial Public Class FRM_DR01_001
                     Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = System.Drawing.Color.Red
-                    ' A log flag of None marks the live record rather than a logged revision.
-                    Case FKDef.genmLogKbn.None
+                    ' A log flag of Cur marks the live record rather than a logged revision.
+                    Case FKDef.genmLogKbn.Cur
                         .Text = "現在"
                         .ForeColor = System.Drawing.Color.Black
                     Case Else
@@ -420,7 +420,7 @@ Partial Public Class FRM_DR01_001
                     SpdComm.SetCellValue_Boolean(spd1_Main,
                                 iDanTop + .Fld(22).Dan,
                                 .Fld(22).Retu,
-                                (PI_Bd(lR).CHECK_MK <> genmCheck.None))
+                                (PI_Bd(lR).CHECK_MK <> 0))
 
                     ' A line with sales category C91 is drawn in blue across every row and column
                     ' of its block, and all other lines in black.

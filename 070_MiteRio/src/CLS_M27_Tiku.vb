@@ -131,7 +131,7 @@ Public Class CLS_M27_Tiku
     '*  戻値            :   Integer               ：  0=正常。　0以外エラー
     '*                  :                         ：15=データが取得できなかった
     '********************************************************************************
-    Public Overloads Function GetTiku(ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, _
+    Public Function GetTiku(ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, _
                                       ByRef PO_ErrMsg As String) As Integer
         Dim intRtn As Integer = -255
         Dim strSQL As String

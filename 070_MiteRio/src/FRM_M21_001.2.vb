@@ -145,7 +145,7 @@ Partial Public Class FRM_M21_001
 
         ' Stays at the error code if an exception is thrown; a return of 0 only means the
         ' background load was started, not that it succeeded.
-        FncShowItiran = gCom_FncCd_ERR_SYS
+        FncShowItiran = RTN_ERR
 
         Try
             'コンソール初期化
@@ -206,7 +206,7 @@ Partial Public Class FRM_M21_001
             ErrMsg = ""
             ' Any Exit Sub below leaves this error code in e.Result, and RunWorkerCompleted then
             ' switches to the InitErr mode.
-            e.Result = gCom_FncCd_ERR_SYS
+            e.Result = RTN_ERR
 
             '抽出処理
             Select Case m_curTaisyo
@@ -266,7 +266,7 @@ Partial Public Class FRM_M21_001
 
             End Select
 
-            e.Result = gCom_FncCd_NML
+            e.Result = RTN_OK
 
 
         Catch ex As Exception
@@ -310,14 +310,14 @@ Partial Public Class FRM_M21_001
             pnl1.Visible = True
 
             'スプレッド列状況初期化
-            m_chgCol = Cl01
+            m_chgCol = enmCol.HenkoFlg
             ' These column positions are fixed for every target. ShowEditor reads m_trkCol and
             ' m_cdCol, so they must be set before any editor is shown.
-            m_delCol = Cl02
-            m_cdCol = Cl03
-            m_nmCol = Cl04
-            m_nm2Col = Cl05
-            m_trkCol = Cl06
+            m_delCol = enmCol.DelBtn
+            m_cdCol = enmCol.Cd
+            m_nmCol = enmCol.Nm
+            m_nm2Col = enmCol.Nm2
+            m_trkCol = enmCol.TrkYmd
 
             ' The add right alone is not enough to show existing rows; at least one of view, edit
             ' or delete is required.
@@ -389,7 +389,7 @@ Partial Public Class FRM_M21_001
 
                     If m_curTaisyo = enmTaisyo.Tekiyou Then
                         ' Nine columns are used for every target, because the fill loops below
-                        ' write up to Cl09.
+                        ' write up to enmCol.Cnter.
                         .ColumnCount = 9
                         .Columns(4).Visible = True
                         .Columns(4).Label = "名称２"
@@ -397,8 +397,8 @@ Partial Public Class FRM_M21_001
                         ' takes it from m_bnrData.
                         .RowCount = m_tekiyouData.Count
 
-                        .Columns(Cl04).Width = 160
-                        .Columns(Cl05).Width = 160
+                        .Columns(enmCol.Nm).Width = 160
+                        .Columns(enmCol.Nm2).Width = 160
 
                     ElseIf m_curTaisyo = enmTaisyo.Bikou Then
                         .ColumnCount = 9
@@ -406,8 +406,8 @@ Partial Public Class FRM_M21_001
                         .Columns(4).Label = "名称２"
                         .RowCount = m_bnrData.Count
 
-                        .Columns(Cl04).Width = 160
-                        .Columns(Cl05).Width = 160
+                        .Columns(enmCol.Nm).Width = 160
+                        .Columns(enmCol.Nm2).Width = 160
 
                     Else
 
@@ -419,61 +419,61 @@ Partial Public Class FRM_M21_001
                         ' get 55 even if they fall inside the TkBnr1 to HnBnr6 range that follows.
                         ' That range check depends on the enum order.
                         If m_curTaisyo = enmTaisyo.Tani Or m_curTaisyo = enmTaisyo.Keisyo Then
-                            .Columns(Cl04).Width = 55
+                            .Columns(enmCol.Nm).Width = 55
                         ElseIf m_curTaisyo >= enmTaisyo.TkBnr1 And m_curTaisyo <= enmTaisyo.HnBnr6 Then
-                            .Columns(Cl04).Width = 160
+                            .Columns(enmCol.Nm).Width = 160
                         ElseIf m_curTaisyo = enmTaisyo.MitTekiyo Then
-                            .Columns(Cl04).Width = 320
+                            .Columns(enmCol.Nm).Width = 320
                         Else
-                            .Columns(Cl04).Width = 95
+                            .Columns(enmCol.Nm).Width = 95
                         End If
                     End If
 
                     ' With zero rows, RowCount - 1 would be -1 and these cell ranges would be
                     ' invalid.
                     If .RowCount <> 0 Then
-                        .Cells(0, Cl02, .RowCount - 1, Cl02).StyleName = C_STYLENAME_DELCHK
-                        .Cells(0, Cl03, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
-                        ' This is set after the text range, which spans Cl03 to the last column,
+                        .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
+                        .Cells(0, enmCol.Cd, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                        ' This is set after the text range, which spans enmCol.Cd to the last column,
                         ' so that the counter column ends up with the integer style.
-                        .Cells(0, Cl09, .RowCount - 1, Cl09).StyleName = C_STYLENAME_INTEGER
+                        .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
                         Dim iRow As Integer
                         Select Case m_curTaisyo
                             Case enmTaisyo.Tekiyou
                                 For iRow = 0 To m_tekiyouData.Count - 1
-                                    .SetValue(iRow, Cl03, m_tekiyouData.Item(iRow).CD)
-                                    .SetValue(iRow, Cl04, m_tekiyouData.Item(iRow).NM1)
-                                    .SetValue(iRow, Cl05, m_tekiyouData.Item(iRow).NM2)
-                                    .SetValue(iRow, Cl06, m_tekiyouData.Item(iRow).TRK_YMD)
-                                    .SetValue(iRow, Cl07, m_tekiyouData.Item(iRow).MNT_YMD)
-                                    .SetValue(iRow, Cl08, m_tekiyouData.Item(iRow).INPMAN_RM)
-                                    .SetValue(iRow, Cl09, m_tekiyouData.Item(iRow).CNTER)
+                                    .SetValue(iRow, enmCol.Cd, m_tekiyouData.Item(iRow).CD)
+                                    .SetValue(iRow, enmCol.Nm, m_tekiyouData.Item(iRow).NM1)
+                                    .SetValue(iRow, enmCol.Nm2, m_tekiyouData.Item(iRow).NM2)
+                                    .SetValue(iRow, enmCol.TrkYmd, m_tekiyouData.Item(iRow).TRK_YMD)
+                                    .SetValue(iRow, enmCol.MntYmd, m_tekiyouData.Item(iRow).MNT_YMD)
+                                    .SetValue(iRow, enmCol.InpmanRm, m_tekiyouData.Item(iRow).INPMAN_RM)
+                                    .SetValue(iRow, enmCol.Cnter, m_tekiyouData.Item(iRow).CNTER)
                                 Next
                             Case enmTaisyo.Bikou
                                 For iRow = 0 To m_bnrData.Count - 1
-                                    .SetValue(iRow, Cl03, m_bnrData.Item(iRow).CD)
-                                    .SetValue(iRow, Cl04, m_bnrData.Item(iRow).NM)
-                                    .SetValue(iRow, Cl05, m_bnrData.Item(iRow).NM2)
-                                    .SetValue(iRow, Cl06, m_bnrData.Item(iRow).TRK_YMD)
-                                    .SetValue(iRow, Cl07, m_bnrData.Item(iRow).MNT_YMD)
-                                    .SetValue(iRow, Cl08, m_bnrData.Item(iRow).INPMAN_RM)
-                                    .SetValue(iRow, Cl09, m_bnrData.Item(iRow).CNTER)
+                                    .SetValue(iRow, enmCol.Cd, m_bnrData.Item(iRow).CD)
+                                    .SetValue(iRow, enmCol.Nm, m_bnrData.Item(iRow).NM)
+                                    .SetValue(iRow, enmCol.Nm2, m_bnrData.Item(iRow).NM2)
+                                    .SetValue(iRow, enmCol.TrkYmd, m_bnrData.Item(iRow).TRK_YMD)
+                                    .SetValue(iRow, enmCol.MntYmd, m_bnrData.Item(iRow).MNT_YMD)
+                                    .SetValue(iRow, enmCol.InpmanRm, m_bnrData.Item(iRow).INPMAN_RM)
+                                    .SetValue(iRow, enmCol.Cnter, m_bnrData.Item(iRow).CNTER)
                                 Next
                             Case Else
-                                ' These targets have no second name, so Cl05 is left empty.
+                                ' These targets have no second name, so enmCol.Nm2 is left empty.
                                 For iRow = 0 To m_bnrData.Count - 1
-                                    .SetValue(iRow, Cl03, m_bnrData.Item(iRow).CD)
-                                    .SetValue(iRow, Cl04, m_bnrData.Item(iRow).NM)
-                                    .SetValue(iRow, Cl06, m_bnrData.Item(iRow).TRK_YMD)
-                                    .SetValue(iRow, Cl07, m_bnrData.Item(iRow).MNT_YMD)
-                                    .SetValue(iRow, Cl08, m_bnrData.Item(iRow).INPMAN_RM)
-                                    .SetValue(iRow, Cl09, m_bnrData.Item(iRow).CNTER)
+                                    .SetValue(iRow, enmCol.Cd, m_bnrData.Item(iRow).CD)
+                                    .SetValue(iRow, enmCol.Nm, m_bnrData.Item(iRow).NM)
+                                    .SetValue(iRow, enmCol.TrkYmd, m_bnrData.Item(iRow).TRK_YMD)
+                                    .SetValue(iRow, enmCol.MntYmd, m_bnrData.Item(iRow).MNT_YMD)
+                                    .SetValue(iRow, enmCol.InpmanRm, m_bnrData.Item(iRow).INPMAN_RM)
+                                    .SetValue(iRow, enmCol.Cnter, m_bnrData.Item(iRow).CNTER)
                                 Next
                         End Select
 
                         ' Locking runs only after all values are filled and covers only the loaded
                         ' rows; the blank row is added after it.
-                        If SetSpdCellLock(0, .RowCount - 1, ErrMsg) < gCom_FncCd_NML Then
+                        If SetSpdCellLock(0, .RowCount - 1, ErrMsg) < RTN_OK Then
                             Exit Sub
                         End If
                     End If
@@ -483,7 +483,7 @@ Partial Public Class FRM_M21_001
 
 
             '一覧末尾に空行を追加
-            If SpdAddRow() < gCom_FncCd_NML Then
+            If SpdAddRow() < RTN_OK Then
                 Exit Sub
             End If
 
@@ -669,21 +669,21 @@ Partial Public Class FRM_M21_001
         Else
 
             Select Case m_curCol
-                Case Cl03   'コード
+                Case enmCol.Cd   'コード
                     '追加の場合のみ
-                    If spdMaster.ActiveSheet.Cells(m_curRow, Cl06).Text = "" Then
+                    If spdMaster.ActiveSheet.Cells(m_curRow, enmCol.TrkYmd).Text = "" Then
 
                         m_curEditor = txtItiranCd
                     Else
                         m_curEditor = Nothing
                     End If
 
-                Case Cl04   '名称
+                Case enmCol.Nm   '名称
                     '文字入力制限
                     txtItiranNm.ImeMode = ImeMode.Hiragana
                     m_curEditor = txtItiranNm
 
-                Case Cl05
+                Case enmCol.Nm2
                     txtItiranNm2.ImeMode = ImeMode.Hiragana
                     m_curEditor = txtItiranNm2
 
@@ -787,7 +787,7 @@ Partial Public Class FRM_M21_001
 
                     '最終行なら空行追加
                     If m_curRow = .RowCount - 1 Then
-                        If SpdAddRow() < gCom_FncCd_NML Then
+                        If SpdAddRow() < RTN_OK Then
                             Exit Sub
                         End If
                     End If

@@ -677,7 +677,7 @@ Partial Public Class FRM_M21_001
 
                     End If
 
-                    If wTyp.KousinSiji <> MstDef.defKousin.Non Then
+                    If wTyp.KousinSiji <> MstDef.defKousin.Skip Then
 
                         ' Code and name are read from fixed columns 2 and 3, and the counter from
                         ' column 8, while the checks read m_cdCol and m_nmCol. A layout change
@@ -758,7 +758,7 @@ Partial Public Class FRM_M21_001
             End If
 
             'トランザクション処理
-            If m_clsTkBnr.m_Com01.BeginTrans() <> 0 Then
+            If m_clsTkBnr._dataAccess.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -796,7 +796,7 @@ Partial Public Class FRM_M21_001
                     End Select
                 Next
 
-                m_clsTkBnr.m_Com01.Commit()
+                m_clsTkBnr._dataAccess.Commit()
                 ' Cleared after Commit so the Finally never rolls back a committed batch.
                 wTrans = False
             End With
@@ -812,7 +812,7 @@ Partial Public Class FRM_M21_001
             If iRtn <> 0 And wTrans = True Then
                 ' This also covers an exception. iRtn is still -255 and wTrans still True, so the
                 ' open transaction is rolled back.
-                m_clsTkBnr.m_Com01.RollBack()
+                m_clsTkBnr._dataAccess.RollBack()
                 wTrans = False
             End If
         End Try
@@ -864,7 +864,7 @@ Partial Public Class FRM_M21_001
 
                     End If
 
-                    If wTyp.KousinSiji <> MstDef.defKousin.Non Then
+                    If wTyp.KousinSiji <> MstDef.defKousin.Skip Then
 
                         wTyp.CD = .Cells(wRow, 2).Text
                         wTyp.KBN = PI_Kbn

@@ -32,7 +32,7 @@ Partial Public Class FRM_M21_001
             End If
 
             'トランザクション開始
-            If Me.m_clsSkBnr.m_Com01.BeginTrans() <> 0 Then
+            If Me.m_clsSkBnr.Database.BeginTrans() <> 0 Then
                 ' bTran is still False here, so the Finally block skips the rollback and only the
                 ' message is returned.
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
@@ -78,7 +78,7 @@ Partial Public Class FRM_M21_001
             Next
 
             'commit
-            Me.m_clsSkBnr.m_Com01.Commit()
+            Me.m_clsSkBnr.Database.Commit()
             ' Cleared right after Commit so the Finally block can never roll back a committed
             ' transaction.
             bTran = False
@@ -96,7 +96,7 @@ Partial Public Class FRM_M21_001
             ' Rolls back only when a transaction was opened and the result is not 0. If Commit
             ' throws, bTran is still True and the result is -255, so the batch is rolled back.
             If SirskBnrWriteList <> 0 And bTran = True Then
-                Me.m_clsSkBnr.m_Com01.RollBack()
+                Me.m_clsSkBnr.Database.RollBack()
                 bTran = False
             End If
 
@@ -153,7 +153,7 @@ Partial Public Class FRM_M21_001
                     End If
 
                     ' Rows left at Non produce no entry and no statement.
-                    If wkData.KousinSiji <> MstDef.defKousin.Non Then
+                    If wkData.KousinSiji <> MstDef.defKousin.Skip Then
                         wkData.KBN = PI_Kbn
                         ' The code comes from column 2. A delete entry carries only the division
                         ' and the code.
@@ -230,7 +230,7 @@ Partial Public Class FRM_M21_001
             End If
 
             'トランザクション開始
-            If Me.m_clsHnBnr.m_Com01.BeginTrans() <> 0 Then
+            If Me.m_clsHnBnr.Session.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -271,7 +271,7 @@ Partial Public Class FRM_M21_001
             Next
 
             'commit
-            Me.m_clsHnBnr.m_Com01.Commit()
+            Me.m_clsHnBnr.Session.Commit()
             ' Cleared so a committed batch is never rolled back.
             bTran = False
             Return 0
@@ -285,7 +285,7 @@ Partial Public Class FRM_M21_001
 
             ' Same rule: rollback only for a failed result with an open transaction.
             If HinBnrWriteList <> 0 And bTran = True Then
-                Me.m_clsHnBnr.m_Com01.RollBack()
+                Me.m_clsHnBnr.Session.RollBack()
                 bTran = False
             End If
 
@@ -333,7 +333,7 @@ Partial Public Class FRM_M21_001
                         End If
                     End If
 
-                    If wkData.KousinSiji <> MstDef.defKousin.Non Then
+                    If wkData.KousinSiji <> MstDef.defKousin.Skip Then
                         wkData.CD = .Cells(lngI, 2).Text
 
                         If wkData.KousinSiji = MstDef.defKousin.Add Or wkData.KousinSiji = MstDef.defKousin.Upd Then
@@ -505,7 +505,7 @@ Partial Public Class FRM_M21_001
                         End If
                     End If
 
-                    If wkData.KousinSiji <> MstDef.defKousin.Non Then
+                    If wkData.KousinSiji <> MstDef.defKousin.Skip Then
                         wkData.CD = .Cells(lngI, 2).Text
 
                         If wkData.KousinSiji = MstDef.defKousin.Add Or wkData.KousinSiji = MstDef.defKousin.Upd Then
@@ -675,7 +675,7 @@ Partial Public Class FRM_M21_001
                         End If
                     End If
 
-                    If wkData.KousinSiji <> MstDef.defKousin.Non Then
+                    If wkData.KousinSiji <> MstDef.defKousin.Skip Then
                         wkData.CD = .Cells(lngI, 2).Text
 
                         If wkData.KousinSiji = MstDef.defKousin.Add Or wkData.KousinSiji = MstDef.defKousin.Upd Then
@@ -845,7 +845,7 @@ Partial Public Class FRM_M21_001
                         End If
                     End If
 
-                    If wkData.KousinSiji <> MstDef.defKousin.Non Then
+                    If wkData.KousinSiji <> MstDef.defKousin.Skip Then
                         wkData.CD = .Cells(lngI, 2).Text
 
                         If wkData.KousinSiji = MstDef.defKousin.Add Or wkData.KousinSiji = MstDef.defKousin.Upd Then

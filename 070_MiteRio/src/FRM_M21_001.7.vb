@@ -38,7 +38,7 @@ Partial Public Class FRM_M21_001
             If PI_WriteData.Count = 0 Then GoTo NoUpdate
 
             'トランザクション開始
-            If m_clsKeisyo.m_Com01.BeginTrans() <> DBClass.C_DBComRtn_Sucsess Then
+            If m_clsKeisyo.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 ' The result stays -255. blnTrans is still False, so no rollback follows.
                 GoTo EndSub
@@ -52,7 +52,7 @@ Partial Public Class FRM_M21_001
                 '更新する内容
                 udtData = PI_WriteData.Item(i)
 
-                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Non）を除く）を更新
+                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Skip）を除く）を更新
                 Select Case udtData.KousinSiji
 
                     'SQL文を表す文字列の取得（Delete）
@@ -159,7 +159,7 @@ EndSub:
                     End If
 
                     '更新データバッファ設定（更新要のデータのみとする）
-                    If udtData.KousinSiji <> MstDef.defKousin.Non Then
+                    If udtData.KousinSiji <> MstDef.defKousin.Skip Then
                         'コード
                         udtData.CD = .Cells(i, 2).Text
                         '削除以外ならデータ設定
@@ -235,7 +235,7 @@ ErrorExit:
             If PI_WriteData.Count = 0 Then GoTo NoUpdate
 
             'トランザクション開始
-            If m_clsMiTeki.m_Com01.BeginTrans() <> DBClass.C_DBComRtn_Sucsess Then
+            If m_clsMiTeki.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo EndSub
             End If
@@ -248,7 +248,7 @@ ErrorExit:
                 '更新する内容
                 udtData = PI_WriteData.Item(i)
 
-                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Non）を除く）を更新
+                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Skip）を除く）を更新
                 Select Case udtData.KousinSiji
 
                     'SQL文を表す文字列の取得（Delete）
@@ -341,7 +341,7 @@ EndSub:
                     End If
 
                     '更新データバッファ設定（更新要のデータのみとする）
-                    If udtData.KousinSiji <> MstDef.defKousin.Non Then
+                    If udtData.KousinSiji <> MstDef.defKousin.Skip Then
                         'コード
                         udtData.CD = .Cells(i, 2).Text
                         '削除以外ならデータ設定
@@ -413,7 +413,7 @@ ErrorExit:
             If PI_WriteData.Count = 0 Then GoTo NoUpdate
 
             'トランザクション開始
-            If m_clsTekiyou.m_Com01.BeginTrans() <> DBClass.C_DBComRtn_Sucsess Then
+            If m_clsTekiyou.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo EndSub
             End If
@@ -426,7 +426,7 @@ ErrorExit:
                 '更新する内容
                 udtData = PI_WriteData.Item(i)
 
-                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Non）を除く）を更新
+                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Skip）を除く）を更新
                 Select Case udtData.KousinSiji
 
                     'SQL文を表す文字列の取得（Delete）
@@ -517,7 +517,7 @@ EndSub:
                     End If
 
                     '更新データバッファ設定（更新要のデータのみとする）
-                    If udtData.KousinSiji <> MstDef.defKousin.Non Then
+                    If udtData.KousinSiji <> MstDef.defKousin.Skip Then
                         'コード
                         udtData.CD = .Cells(i, 2).Text
                         '削除以外ならデータ設定
@@ -589,7 +589,7 @@ ErrorExit:
             If PI_WriteData.Count = 0 Then GoTo NoUpdate
 
             'トランザクション開始
-            If m_clsBikou.m_Com01.BeginTrans() <> DBClass.C_DBComRtn_Sucsess Then
+            If m_clsBikou.m_Com01.BeginTrans() <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo EndSub
             End If
@@ -602,7 +602,7 @@ ErrorExit:
                 '更新する内容
                 udtData = PI_WriteData.Item(i)
 
-                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Non）を除く）を更新
+                '更新の対象外になっていない内容（更新区分が変更なし （defKousin.Skip）を除く）を更新
                 Select Case udtData.KousinSiji
 
                     'SQL文を表す文字列の取得（Delete）

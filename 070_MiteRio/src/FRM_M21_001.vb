@@ -49,7 +49,7 @@ Partial Public Class FRM_M21_001
     Private m_tekiyouData As List(Of CLS_M08_Tekiyou.gtypTekiyou)
     Private m_clsTkBnr As CLS_M31_TokskBnr
     Private m_clsSkBnr As CLS_M41_SirskBnr
-    Private m_clsHnBnr As CLS_M51_HinBnr
+    Private m_clsHnBnr As ProductClassRepository
     Private m_clsSoBnr As CLS_M49_SoukoBnr
 
     Private m_clsTiku As CLS_M27_Tiku
@@ -124,7 +124,7 @@ Partial Public Class FRM_M21_001
 
             m_clsTkBnr = New CLS_M31_TokskBnr(FK01.gcnnMain)
             m_clsSkBnr = New CLS_M41_SirskBnr(FK01.gcnnMain)
-            m_clsHnBnr = New CLS_M51_HinBnr(FK01.gcnnMain)
+            m_clsHnBnr = New ProductClassRepository(FK01.gcnnMain)
             m_clsSoBnr = New CLS_M49_SoukoBnr(FK01.gcnnMain)
             m_clsTiku = New CLS_M27_Tiku(FK01.gcnnMain)
             m_clsTani = New CLS_M21_Tani(FK01.gcnnMain)

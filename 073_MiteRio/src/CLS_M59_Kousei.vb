@@ -649,7 +649,7 @@ Public Class CLS_M59_Kousei
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function FncUpdate_M52_HIN(ByRef PI_HinCd As String, _
-                              ByRef PI_KouseiFl As KouseiDefinitions.genmKouseiFl, _
+                              ByRef PI_KouseiFl As FKDef.genmKouseiFl, _
                               ByRef PO_ErrMsg As String) As Integer
 
         Const C_MY_NAME As String = "FncUpdate_M52_HIN"
@@ -926,7 +926,7 @@ Public Class CLS_M59_Kousei
             End If
 
             '商品マスタの構成品フラグを未登録に更新
-            RtnCode = FncUpdate_M52_HIN(PI_KanseiHinCd, KouseiDefinitions.genmKouseiFl.Nasi, PO_ErrMsg)
+            RtnCode = FncUpdate_M52_HIN(PI_KanseiHinCd, FKDef.genmKouseiFl.Nasi, PO_ErrMsg)
             If RtnCode < 0 Then
                 Exit Try
             End If
@@ -1443,7 +1443,7 @@ Public Class CLS_M59_Kousei
     ''' </summary>
     Public Structure gtypKouseiBd
         Dim KANSEIHIN_CD As String
-        Dim KOUSEI_FL As KouseiDefinitions.genmKouseiFl
+        Dim KOUSEI_FL As FKDef.genmKouseiFl
         Dim LINE_NO As Integer
         Dim ItemCode As String
         Dim ItemName As String
@@ -1460,7 +1460,7 @@ Public Class CLS_M59_Kousei
 
         Public Sub Initialize()
             Me.KANSEIHIN_CD = ""
-            Me.KOUSEI_FL = KouseiDefinitions.genmKouseiFl.KanseiHin
+            Me.KOUSEI_FL = FKDef.genmKouseiFl.KanseiHin
             Me.LINE_NO = 0
             Me.ItemCode = ""
             Me.ItemName = ""
@@ -1484,7 +1484,7 @@ Public Class CLS_M59_Kousei
     ''' </summary>
     Public Structure BomHeader
         Dim KANSEIHIN_CD As String
-        Dim KOUSEI_FL As KouseiDefinitions.genmKouseiFl
+        Dim KOUSEI_FL As FKDef.genmKouseiFl
         Dim KANSEIHIN_Nm As String      'M52_HIN.HIN_NM
         Dim KANSEIHIN_Nm2 As String     'M52_HIN.HIN_NM2
         ''' <summary>
@@ -1502,7 +1502,7 @@ Public Class CLS_M59_Kousei
 
         Public Sub Initialize()
             Me.KANSEIHIN_CD = ""
-            Me.KOUSEI_FL = KouseiDefinitions.genmKouseiFl.KanseiHin
+            Me.KOUSEI_FL = FKDef.genmKouseiFl.KanseiHin
             Me.KANSEIHIN_Nm = ""
             Me.KANSEIHIN_Nm2 = ""
             Lines = New List(Of gtypKouseiBd)

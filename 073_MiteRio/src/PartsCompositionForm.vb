@@ -1592,9 +1592,9 @@ KEY_HANDLED:
                 ' code.
                 kousei.KANSEIHIN_CD = m_kanseiHinCd
                 If radFl_Kousei.Checked = True Then
-                    kousei.KOUSEI_FL = KouseiDefinitions.genmKouseiFl.KanseiHin
+                    kousei.KOUSEI_FL = FKDef.genmKouseiFl.KanseiHin
                 Else
-                    kousei.KOUSEI_FL = KouseiDefinitions.genmKouseiFl.SetHin
+                    kousei.KOUSEI_FL = FKDef.genmKouseiFl.SetHin
                 End If
                 kousei.INPMAN = FK01.gstrInpMan
                 ' The operation follows the mode label: "新規" inserts, and any other text updates.
@@ -1813,7 +1813,7 @@ KEY_HANDLED:
             Select Case rtn
                 ' No data for the code is treated as success, and the empty m_kouseiHin then means
                 ' a new registration.
-                Case C_OK, C_CONH_NOTHING
+                Case C_OK, C_NOTHING
                     e.Result = C_OK
             End Select
 
@@ -1879,7 +1879,7 @@ KEY_HANDLED:
                     '画面へデータセット
                     m_kanseihinCnter = m_kouseiHin(0).CNTER
                     lblBuhinSu.Text = m_kouseiHin(0).Lines.Count
-                    If m_kouseiHin(0).KOUSEI_FL = KouseiDefinitions.genmKouseiFl.SetHin Then
+                    If m_kouseiHin(0).KOUSEI_FL = FKDef.genmKouseiFl.SetHin Then
                         radFl_Set.Checked = True
                     Else
                         radFl_Kousei.Checked = True
@@ -2020,7 +2020,7 @@ KEY_HANDLED:
                 '商品情報取得
                 rtn = m_clsHin.GetOneHin(PI_HinCd, hin, msg, MstDef.defFindSiyoKbn.All)
                 If rtn <> C_OK Then
-                    If rtn = C_CONH_NOTHING Then
+                    If rtn = C_NOTHING Then
                         msg = "商品情報が取得できませんでした"
                     End If
                     Exit Try

@@ -1587,7 +1587,7 @@ Public Class FRM_M09_001
                                 HinInsatu_Retrying.KousinSiji = defKousin.Upd
                             End If
                         End If
-                        If HinInsatu_Retrying.KousinSiji <> defKousin.Non Then
+                        If HinInsatu_Retrying.KousinSiji <> defKousin.Skip Then
                             ' The same code box holds a customer or a supplier code, depending on
                             ' the target.
                             HinInsatu_Retrying.TOKSK_CD = txtTokskCd.Text             '得意先・仕入先コード

@@ -91,7 +91,7 @@ Public Class FRM_M09_002
     ''' </summary>
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnText.Click, btnExcel.Click
         Dim wkErrMsg As String = ""
-        Dim wkFrm As FRM_FK09_001 = Nothing
+        Dim wkFrm As MasterOutputForm = Nothing
         Dim wkRet As Integer
 
         Try
@@ -101,9 +101,9 @@ Public Class FRM_M09_002
             End If
 
             If CType(sender, Control).Name = "btnExcel" Then
-                wkFrm = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "印刷用商品コード")
+                wkFrm = New MasterOutputForm(MstDef.defMstOutListType.Excel, "印刷用商品コード")
             Else
-                wkFrm = New FRM_FK09_001(MstDef.defMstOutListType.Text, "印刷用商品コード")
+                wkFrm = New MasterOutputForm(MstDef.defMstOutListType.Text, "印刷用商品コード")
             End If
 
             '出力項目を作成
@@ -135,7 +135,7 @@ Public Class FRM_M09_002
             Else
                 '操作ログ
                 FK01_WriteOpeLog("テキスト", lblToksk.Text & ": " & txtTokskCd.Text & ", 商品コード: " & txtCd1.Text & "  " & txtCd2.Text)        '操作ログ出力
-                wkRet = Me.MakeTxt(wkFrm.m_SelCol, wkFrm.m_FileName, wkFrm.m_ColTitle, wkFrm.m_Kugiri, wkFrm.m_Kakomi, wkErrMsg)
+                wkRet = Me.MakeTxt(wkFrm.m_SelCol, wkFrm.m_FileName, wkFrm.m_ColTitle, wkFrm.Delimiter, wkFrm.m_Kakomi, wkErrMsg)
                 If wkRet < 0 Then Exit Try
 
 

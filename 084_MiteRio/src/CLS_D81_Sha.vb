@@ -191,7 +191,7 @@ Public Class CLS_D81_Sha
             DENKU_RM = ""
             KAZEI_RM = ""
             KOZA_NM = ""
-            KOZA_SYU = genmKozaSyu.ZenginKyoukai
+            KOZA_SYU = genmKozaSyu.Futu
 
             TOKSK_RM = ""
         End Sub
@@ -2672,7 +2672,7 @@ Public Class CLS_D81_Sha
             wkSql &= " (SUM(SB.MIHA_ZEIOFF) * DK.KAIK_FUGO) AS MIHA_ZEIOFF, "
             wkSql &= " (SUM(SB.MIHA_ZEI) * DK.KAIK_FUGO) AS MIHA_ZEI, "
             wkSql &= " (SUM(SB.MIHA_ZEI) * DK.KAIK_FUGO) AS MIHA_IKKATUZEI, "
-            wkSql &= " " & CType(genmKeijo_FL.mKeijo_FLTrue, Integer) & " AS KEIJO_FL, "  '計上済み
+            wkSql &= " " & CType(genmKeijoFl.Sumi, Integer) & " AS KEIJO_FL, "  '計上済み
 
             wkSql &= " '" & PI_MntYmd & "' AS TRK_YMD, "
             wkSql &= " '" & PI_MntYmd & "' AS MNT_YMD, "
@@ -2833,7 +2833,7 @@ Public Class CLS_D81_Sha
             wkSql &= " (SUM(SB.ZEIOFF) * DK.KAIK_FUGO) AS ZEIOFF, "
             wkSql &= " (SUM(SB.ZEI) * DK.KAIK_FUGO) AS ZEI, "
             wkSql &= " (SUM(SB.ZEI) * DK.KAIK_FUGO) AS IKKATUZEI, "
-            wkSql &= " " & CType(genmKeijo_FL.mKeijo_FLTrue, Integer) & " AS KEIJO_FL, "  '計上済み
+            wkSql &= " " & CType(genmKeijoFl.Sumi, Integer) & " AS KEIJO_FL, "  '計上済み
             wkSql &= " '" & PI_MntYmd & "' AS TRK_YMD, "
             wkSql &= " '" & PI_MntYmd & "' AS MNT_YMD, "
             wkSql &= " '" & gstrInpMan & "' AS INPMAN "
@@ -2989,7 +2989,7 @@ Public Class CLS_D81_Sha
             wkSql &= " (SUM(SB.ZEIOFF) * DK.MHAR_FUGO) AS ZEIOFF, "
             wkSql &= " (SUM(SB.ZEI) * DK.MHAR_FUGO) AS ZEI, "
             wkSql &= " 0 AS IKKATUZEI, "
-            wkSql &= " " & CType(genmKeijo_FL.mKeijo_FLTrue, Integer) & " AS KEIJO_FL, "  '計上済み
+            wkSql &= " " & CType(genmKeijoFl.Sumi, Integer) & " AS KEIJO_FL, "  '計上済み
 
             wkSql &= " '" & PI_MntYmd & "' AS TRK_YMD, "
             wkSql &= " '" & PI_MntYmd & "' AS MNT_YMD, "
@@ -3391,16 +3391,16 @@ Public Class CLS_D81_Sha
             wkSb.AppendLine(" D32.MEI_SEQ, ")
             wkSb.AppendLine(" " & PI_ShaDataNo & " AS SHA_DATA_NO, ")
             wkSb.AppendLine(" (CASE ")
-            wkSb.AppendLine("   WHEN (C06.ZEIDEN_FL = " & CType(genmZeiDen_FL.mZeiDen_FLTrue, Integer) & ") THEN D32.IKKATUZEI ")
+            wkSb.AppendLine("   WHEN (C06.ZEIDEN_FL = " & CType(genmZeidenFl.ZeiLine, Integer) & ") THEN D32.IKKATUZEI ")
             wkSb.AppendLine("   ELSE D32.KIN ")
             wkSb.AppendLine("  END) AS KESI_KIN, ")
             wkSb.AppendLine(" (CASE ")
-            wkSb.AppendLine("   WHEN (C06.ZEIDEN_FL = " & CType(genmZeiDen_FL.mZeiDen_FLTrue, Integer) & ") THEN D32.KAIK_IKKATUZEI ")
+            wkSb.AppendLine("   WHEN (C06.ZEIDEN_FL = " & CType(genmZeidenFl.ZeiLine, Integer) & ") THEN D32.KAIK_IKKATUZEI ")
             wkSb.AppendLine("   WHEN (D32.DENKU_CD = '114') THEN 0 ")
             wkSb.AppendLine("   ELSE D32.KIN ")
             wkSb.AppendLine("  END) AS KAIK_KESI_KIN, ")
             wkSb.AppendLine(" (CASE ")
-            wkSb.AppendLine("   WHEN (C06.ZEIDEN_FL = " & CType(genmZeiDen_FL.mZeiDen_FLTrue, Integer) & ") THEN D32.MIHA_IKKATUZEI ")
+            wkSb.AppendLine("   WHEN (C06.ZEIDEN_FL = " & CType(genmZeidenFl.ZeiLine, Integer) & ") THEN D32.MIHA_IKKATUZEI ")
             wkSb.AppendLine("   WHEN (D32.DENKU_CD = '114') THEN D32.KIN ")
             wkSb.AppendLine("   ELSE 0 ")
             wkSb.AppendLine("  END) AS MIHA_KESI_KIN, ")
@@ -3415,11 +3415,11 @@ Public Class CLS_D81_Sha
             wkSb.AppendLine("   D32.DENKU_CD = C06.DENKU_CD) ")
             wkSb.AppendLine("WHERE ")
             wkSb.AppendLine(" D32.DATA_NO = " & PI_SirDataNo & " AND ")
-            wkSb.AppendLine(" C06.GENKAKE_FL = " & CType(genmGenkake_Fl.mGenkake_FLTrue, Integer) & " AND ")
+            wkSb.AppendLine(" C06.GENKAKE_FL = " & CType(genmGenKakeFl.Cash, Integer) & " AND ")
             '金額がゼロの場合は作らない
             wkSb.AppendLine(" NOT( ")
-            wkSb.AppendLine("     (C06.ZEIDEN_FL = " & CType(genmZeiDen_FL.mZeiDen_FLTrue, Integer) & " AND D32.IKKATUZEI = 0) OR ")
-            wkSb.AppendLine("     (C06.ZEIDEN_FL <> " & CType(genmZeiDen_FL.mZeiDen_FLTrue, Integer) & " AND D32.KIN = 0) ")
+            wkSb.AppendLine("     (C06.ZEIDEN_FL = " & CType(genmZeidenFl.ZeiLine, Integer) & " AND D32.IKKATUZEI = 0) OR ")
+            wkSb.AppendLine("     (C06.ZEIDEN_FL <> " & CType(genmZeidenFl.ZeiLine, Integer) & " AND D32.KIN = 0) ")
             wkSb.AppendLine("    ) AND ")
             wkSb.AppendLine(" D32.KAISYA_CD = '" & PI_KaisyaCd & "' ")
 

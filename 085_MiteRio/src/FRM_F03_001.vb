@@ -148,7 +148,7 @@ Public Class FRM_F03_001
                 ' DialogResult to Abort. The g_cls objects below are not created in that case.
                 Exit Sub
             End If
-            g_clsNYU = New CLS_D41_Nsk(gcnnMain)
+            g_clsNYU = New StockMovementSlips(gcnnMain)
             g_clsHin = New CLS_M52_Hin(gcnnMain)
             g_clsSouko = New CLS_M50_Souko(gcnnMain)
 

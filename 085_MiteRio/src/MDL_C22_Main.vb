@@ -53,7 +53,7 @@ Module MDL_C22_Main
     ' 二重起動をチェックするためのMutexオブジェクト
     Private m_mutex As Mutex
 
-    Public g_clsNYU As CLS_D41_Nsk
+    Public g_clsNYU As StockMovementSlips
 
     Public g_clsHin As CLS_M52_Hin
     Public g_clsSouko As CLS_M50_Souko

@@ -3,6 +3,15 @@ Option Explicit On
 Imports System.Text
 
 Module MDL_F03_001
+    '-- 戻り値(画面側 FRM_F03_001 の DataImport 判定: 0,10,100,-50,-150,-100) ------------
+    Private Const RTN_SUC_WARNING As Integer = 10         '正常(警告あり)
+    Private Const RTN_CANCEL As Integer = 100             'キャンセル
+    Private Const RTN_ERR_SYORIGAI As Integer = -50       '取込データエラー
+    Private Const RTN_ERR_SYSTEM As Integer = -255        'システムエラー
+    Private Const RTN_NG_NO_DATA As Integer = 15          '該当データなし
+    Private Const RTN_NG_SEARCH_M50 As Integer = 15       '倉庫マスタに未登録
+    Private Const RTN_NG_SEARCH_M51 As Integer = 15       '担当者マスタに未登録(FK02_Search_Tanto の該当なし)
+    Private Const RTN_NG_SEARCH_M52 As Integer = 15       '商品マスタに未登録
     '-- グローバル変数領域 ---------------------------------------------------------------
     Public g_Souko As CLS_M50_Souko.gtypSouko                     '倉庫マスタ
     '-- モジュール変数領域 ---------------------------------------------------------------
@@ -25,7 +34,7 @@ Module MDL_F03_001
     '---- DB更新データ格納構造体 ----------
 #Region "DB登録用データ"
     Private m_BdTotal As typBdTotal             '明細参照構造体
-    Private m_ImpDenpyoLst As List(Of CLS_D41_Nsk.gtypNskHd)    'インポートデータ登録データ
+    Private m_ImpDenpyoLst As List(Of StockMovementSlips.MovementHeader)    'インポートデータ登録データ
     Private m_SyoriCnt As MDL_C22_Main.gtypSyoriCnt             '内部処理用集計カウント
 #End Region
 
@@ -979,8 +988,8 @@ ExitFunction:
         Dim intRtn As Integer = RTN_ERR_SYSTEM
         Dim intCallRtn As Integer
 
-        Dim tmpHd As New CLS_D41_Nsk.gtypNskHd      '伝票情報
-        Dim tmpBd As New CLS_D41_Nsk.gtypNskBd      '明細情報
+        Dim tmpHd As New StockMovementSlips.MovementHeader      '伝票情報
+        Dim tmpBd As New StockMovementSlips.MovementLine      '明細情報
         Dim lngUpdKari As Integer = 0               '伝票内明細件数
         Dim tmpDate As String = "------dummy------"
         Dim tmpDate2 As String = "------dummy------"
@@ -989,7 +998,7 @@ ExitFunction:
         Dim intBdCnt As Integer = 0                 '明細行番号カウンタ
 
         Try
-            m_ImpDenpyoLst = New List(Of CLS_D41_Nsk.gtypNskHd)
+            m_ImpDenpyoLst = New List(Of StockMovementSlips.MovementHeader)
             PO_ErrMsg = ""
 
             '-- プログレスバーの初期化 ----
@@ -1083,7 +1092,7 @@ ExitFunction:
     ''' </returns>
     ''' <remarks></remarks>
     Private Function SetHdStruct(ByVal PI_ImpRow As DataRow, _
-                                 ByRef PO_HdStruct As CLS_D41_Nsk.gtypNskHd, _
+                                 ByRef PO_HdStruct As StockMovementSlips.MovementHeader, _
                                  ByRef PO_ErrMsg As String) As Integer
         Const THIS_METHOD_NAME As String = "Function SetHdStruct()"
         Dim intRtn As Integer = RTN_ERR_SYSTEM
@@ -1143,7 +1152,7 @@ ExitFunction:
             PO_HdStruct.DENH_FL = 0
             PO_HdStruct.INPMAN = gstrInpMan
             PO_HdStruct.IMPORT_FL = 1
-            PO_HdStruct.KousinSiji = CLS_D41_Nsk.enmKouSiji.Add
+            PO_HdStruct.KousinSiji = StockMovementSlips.UpdateAction.Add
 
             intRtn = RTN_OK
 
@@ -1168,7 +1177,7 @@ ExitFunction:
     ''' <remarks></remarks>
     Private Function SetBdStruct(ByVal PI_ImpRow As DataRow, _
                                 ByVal PI_nLineNo As Integer, _
-                                ByRef PO_BdStruct As CLS_D41_Nsk.gtypNskBd, _
+                                ByRef PO_BdStruct As StockMovementSlips.MovementLine, _
                                 ByRef PO_ErrMsg As String) As Integer
         Const THIS_METHOD_NAME As String = "Function SetBdStruct()"
         Dim intRtn As Integer = RTN_ERR_SYSTEM
@@ -1234,7 +1243,7 @@ ExitFunction:
             End If
 
             PO_BdStruct.INPMAN = gstrInpMan
-            PO_BdStruct.KousinSiji = CLS_D41_Nsk.enmKouSiji.Add
+            PO_BdStruct.KousinSiji = StockMovementSlips.UpdateAction.Add
 
             intRtn = RTN_OK
 

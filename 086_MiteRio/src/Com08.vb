@@ -51,7 +51,7 @@ Public Module Com08
             PO_ErrMsg = ""
 
             ' エクセルクラスの存在確認
-            Dim t As Type = Type.GetTypeFromProgID("Excel.Application")
+            Dim t As Type = Type.GetType("Excel.Application, Excel")
             If t Is Nothing Then
                 PO_ErrMsg = "エクセルがインストールされていません"
                 ' Ret stays -255 with the message set. Finally finds no objects to release.
@@ -176,7 +176,7 @@ Public Module Com08
             PO_ErrMsg = ""
 
             ' エクセルクラスの存在確認
-            Dim t As Type = Type.GetTypeFromProgID("Excel.Application")
+            Dim t As Type = Type.GetType("Excel.Application, Excel")
             If t Is Nothing Then
                 PO_ErrMsg = "エクセルがインストールされていません"
                 Exit Try   ' エクセルがインストールされていない場合は終了

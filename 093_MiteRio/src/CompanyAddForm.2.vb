@@ -399,7 +399,7 @@ Partial Public Class CompanyAddForm
         ' checks sets it to 0.
         Dim wkRtnCode As Integer = -255
         Dim wkckRTCode As Integer
-        Dim typKaisya As New CompanyRecord
+        Dim typKaisya As New CompanyRepository.CompanyRecord
 
         Try
             '会社名　必須項目チェック　※規定項目

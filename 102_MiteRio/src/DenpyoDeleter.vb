@@ -17,9 +17,9 @@ Module DenpyoDeleter
     Private m_clsUri As CLS_D11_Uri    '売上クラス
     Private m_clsHtu As CLS_D21_Htu    '発注クラス
     Private m_clsSir As CLS_D31_Sir    '仕入クラス
-    Private m_clsNsk As CLS_D41_Nsk    '入出庫クラス
-    Private m_clsPrd As CLS_D61_Prd    '生産クラス
-    Private m_clsNyk As CLS_D71_Nyk    '入金クラス
+    Private m_clsNsk As StockMovementSlips    '入出庫クラス
+    Private m_clsPrd As ProductionSlipStore    '生産クラス
+    Private m_clsNyk As ReceiptDataAccess    '入金クラス
     Private m_clsSha As CLS_D81_Sha    '支払クラス
 #End Region
 
@@ -430,7 +430,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsNsk = New CLS_D41_Nsk(FK01.gcnnMain)
+            m_clsNsk = New StockMovementSlips(FK01.gcnnMain)
 
             If InsertDelWK_Nsk(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -488,7 +488,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsPrd = New CLS_D61_Prd(FK01.gcnnMain)
+            m_clsPrd = New ProductionSlipStore(FK01.gcnnMain)
 
             If InsertDelWK_Prd(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -546,7 +546,7 @@ Module DenpyoDeleter
 
         Try
 
-            m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
+            m_clsNyk = New ReceiptDataAccess(FK01.gcnnMain)
 
             If InsertDelWK_Nyk(PO_ErrMsg) <> 0 Then Return iRet
 
@@ -610,7 +610,7 @@ Module DenpyoDeleter
                         ' not by table-wide SQL.
                         m_clsNyk.m_Joken.FuriOyaDataNo = CInt(dsNyk.Tables(0).Rows(i)("DATA_NO"))
 
-                        Dim typNykHdLst As New List(Of CLS_D71_Nyk.gtypNykHd)
+                        Dim typNykHdLst As New List(Of ReceiptDataAccess.ReceiptHeader)
                         ' A failure here or in one DeleteOneDenpyo returns -255. The slips handled
                         ' before it stay deleted.
                         If m_clsNyk.GetDenpyoLst(typNykHdLst, PO_ErrMsg, True) < 0 Then Return iRet

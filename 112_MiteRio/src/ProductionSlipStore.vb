@@ -70,7 +70,7 @@ Public Class ProductionSlipStore
         Dim Hin_KAZEI_SIRCD As String       '品．課税仕入先CD
         Dim Hin_TANI_JUR As Decimal         '品．単位重量
         Dim Hin_HIRI_SUR As Decimal         '品．秤量数量
-        Dim Hin_ZAIKO_YOUHI As StockNeedFlag    '品.在庫要否ＦＬ
+        Dim Hin_ZAIKO_YOUHI As genmZaikoYouhi    '品.在庫要否ＦＬ
         Dim Hin_GENKA_HOU As genmGenkaHou       '品.原価方法
         Dim Hin_KNG_HSU_FL As genmKngHsuFl      '品.金額端数ＦＬ
 
@@ -126,7 +126,7 @@ Public Class ProductionSlipStore
             Hin_KAZEI_SIRCD = ""    '品．課税仕入先CD
             Hin_TANI_JUR = 0        '品．単位重量
             Hin_HIRI_SUR = 0        '品．秤量数量
-            Hin_ZAIKO_YOUHI = StockNeedFlag.NotNeed     '品.在庫要否ＦＬ
+            Hin_ZAIKO_YOUHI = genmZaikoYouhi.NotNeed     '品.在庫要否ＦＬ
             Hin_GENKA_HOU = genmGenkaHou.StandardCost   '品.原価方法
             Hin_KNG_HSU_FL = genmKngHsuFl.Down          '品.金額端数ＦＬ
 

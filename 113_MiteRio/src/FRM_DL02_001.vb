@@ -161,7 +161,7 @@ Public Class FRM_DL02_001
 
             'コンボボックスの設定
             Call FK04.FK04_SetCombo_Jigyou(True, StrMsg, cboJigyou)
-            Call FK04.FK04_GetComboSelectIndex(cboJigyou, m_Joken.JigyouCd, True, -1, 0)
+            Call FK04.FK04_GetComboSelectIndex(cboJigyou, m_Joken.BusinessCode, True, -1, 0)
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -572,22 +572,22 @@ Public Class FRM_DL02_001
             End Select
 
             '受注No
-            m_Joken.JyuNoFr = Me.txtJyuNoFr.Text.Trim
-            m_Joken.JyuNoTo = Me.txtJyuNoTo.Text.Trim
+            m_Joken.OrderNoFrom = Me.txtJyuNoFr.Text.Trim
+            m_Joken.OrderNoTo = Me.txtJyuNoTo.Text.Trim
 
             '得意先コード
             m_Joken.TokskCd = Me.txtTokskCd.Text.Trim
 
             '納期
-            m_Joken.NoukiYmdFr = Me.txtNoukiYmdFr.Text.Trim
-            m_Joken.NoukiYmdTo = Me.txtNoukiYmdTo.Text.Trim
+            m_Joken.DeliveryDateFrom = Me.txtNoukiYmdFr.Text.Trim
+            m_Joken.DeliveryDateTo = Me.txtNoukiYmdTo.Text.Trim
 
             '更新日付
-            m_Joken.ChgYmdFr = Me.txtChgYmdFr.Text.Trim
-            m_Joken.ChgYmdTo = Me.txtChgYmdTo.Text.Trim
+            m_Joken.ChangeDateFrom = Me.txtChgYmdFr.Text.Trim
+            m_Joken.ChangeDateTo = Me.txtChgYmdTo.Text.Trim
 
             '事業所コード
-            m_Joken.JigyouCd = CType(cboJigyou.SelectedItem.Tag, String).Trim
+            m_Joken.BusinessCode = CType(cboJigyou.SelectedItem.Tag, String).Trim
 
             If m_frmSyori IsNot Nothing Then
                 m_frmSyori.SetBarValue(1, 0, 0)
@@ -1059,7 +1059,7 @@ Public Class FRM_DL02_001
 
                 ' Orders print latest delivery date first, then by descending order number within
                 ' a date; the grid order has no effect.
-                drs = Me.m_dtPrintOn.Select("", "NOUKI_YMD DESC, JYU_NO DESC ")
+                drs = m_dtPrintOn.Select("", "NOUKI_YMD DESC, JYU_NO DESC ")
                 For i = 0 To drs.Length - 1
                     ' A failing order stops the whole run. PrintDenpyo has already shown its own
                     ' message, so PO_ErrMsg stays empty and the caller exits without another.
@@ -1396,7 +1396,7 @@ Public Class FRM_DL02_001
                 .Report.Start(ReportMode.Immediate, m_nowDocNm)
                 .Report.File()
 
-                drs = Me.m_dtPrintOn.Select("", "NOUKI_YMD DESC, JYU_NO DESC ")
+                drs = m_dtPrintOn.Select("", "NOUKI_YMD DESC, JYU_NO DESC ")
                 For i = 0 To drs.Length - 1
                     If PrintDenpyo_Souko(CInt(drs(i).Item("JDATA_NO"))) < 0 Then
                         Exit Try
@@ -1857,7 +1857,7 @@ Public Class FRM_DL02_001
             Dim i As Integer
             For i = 0 To 1
 
-                If Me.m_chkInsatuOn(i).Checked = True Then
+                If m_chkInsatuOn(i).Checked = True Then
                     Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "1")
                 Else
                     Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, m_iniKeyInsatuOn(i), "0")

@@ -18,9 +18,9 @@ Module CostRecalcModule
     ''' </summary>
     Private m_dsRuikei As DataSet  '倉庫商品別累計表 取得結果
 
-    Private m_clsNsk As CLS_D41_Nsk
+    Private m_clsNsk As StockMovementSlips
     Private m_clsUri As CLS_D11_Uri
-    Private m_clsPrd As CLS_D61_Prd
+    Private m_clsPrd As ProductionSlipStore
 
     ''' <summary>
     ''' One queued line change, later written to WF10_CALC_GENKA by InsertWk. DEM_BNR_CD goes into
@@ -348,9 +348,9 @@ Module CostRecalcModule
         Try
             PO_ErrMsg = ""
 
-            m_clsNsk = New CLS_D41_Nsk(gcnnMain)
+            m_clsNsk = New StockMovementSlips(gcnnMain)
             m_clsUri = New CLS_D11_Uri(gcnnMain)
-            m_clsPrd = New CLS_D61_Prd(gcnnMain)
+            m_clsPrd = New ProductionSlipStore(gcnnMain)
 
             '累計表更新用ワーク
             m_LstInsertWk_Nsk = New List(Of typInsertWk)
@@ -2472,7 +2472,7 @@ Module CostRecalcModule
         Dim WW_FNC_RtnCode As Integer
 
         Dim WW_SvrDateTime As String
-        Dim WW_Hd As CLS_D41_Nsk.gtypNskHd = Nothing
+        Dim WW_Hd As StockMovementSlips.MovementHeader = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -2493,7 +2493,7 @@ Module CostRecalcModule
             '各明細行の更新
             For WW_BdIdx = 0 To PI_NskHd.Lines.Count - 1
                 For WW_Bdwk_Idx = 0 To WW_Hd.Bd.Count - 1
-                    Dim WW_BdWK As New CLS_D41_Nsk.gtypNskBd
+                    Dim WW_BdWK As New StockMovementSlips.MovementLine
                     WW_BdWK = WW_Hd.Bd(WW_Bdwk_Idx)
 
                     If PI_NskHd.Lines(WW_BdIdx).MEI_SEQ = WW_BdWK.MEI_SEQ Then
@@ -2502,14 +2502,14 @@ Module CostRecalcModule
                         WW_BdWK.KIN = PI_NskHd.Lines(WW_BdIdx).KIN
                         WW_BdWK.ZEIOFF = PI_NskHd.Lines(WW_BdIdx).ZEIOFF
                         WW_BdWK.ZEI = PI_NskHd.Lines(WW_BdIdx).ZEI
-                        WW_BdWK.KousinSiji = CLS_D41_Nsk.enmKouSiji.Upd
+                        WW_BdWK.KousinSiji = StockMovementSlips.UpdateAction.Update
                         WW_Hd.Bd(WW_Bdwk_Idx) = WW_BdWK
                         Exit For
                     End If
                 Next
             Next
 
-            WW_Hd.KousinSiji = CLS_D41_Nsk.enmKouSiji.Upd
+            WW_Hd.KousinSiji = StockMovementSlips.UpdateAction.Update
             WW_FNC_RtnCode = m_clsNsk.UpdateOneDenpyo(WW_Hd,
                                                       WW_SvrDateTime,
                                                       False,
@@ -2589,8 +2589,6 @@ Module CostRecalcModule
             WW_FNC_RtnCode = m_clsUri.UpdateOneDenpyo(WW_Hd,
                                                          WW_SvrDateTime,
                                                          False,
-                                                         WW_Hd.KEIJO_FL,
-                                                         WW_SvrDateTime,
                                                          PO_ErrMsg,
                                                          False, False)
             Select Case WW_FNC_RtnCode
@@ -2626,7 +2624,7 @@ Module CostRecalcModule
         Dim WW_RtnCode As Integer = -255
         Dim WW_FNC_RtnCode As Integer
         Dim WW_SvrDateTime As String
-        Dim WW_Hd As CLS_D61_Prd.gtypPrdHd = Nothing
+        Dim WW_Hd As ProductionSlipStore.ProductionHeader = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -2647,20 +2645,20 @@ Module CostRecalcModule
             '各明細行の更新
             For WW_BdIdx = 0 To PI_PrdHd.Lines.Count - 1
                 For WW_Bdwk_Idx = 0 To WW_Hd.Bd.Count - 1
-                    Dim WW_BdWK As New CLS_D61_Prd.gtypPrdBd
+                    Dim WW_BdWK As New ProductionSlipStore.ProductionDetail
                     WW_BdWK = WW_Hd.Bd(WW_Bdwk_Idx)
 
                     If PI_PrdHd.Lines(WW_BdIdx).MEI_SEQ = WW_BdWK.MEI_SEQ Then
                         WW_BdWK.TANKA = PI_PrdHd.Lines(WW_BdIdx).TANKA
                         WW_BdWK.KIN = PI_PrdHd.Lines(WW_BdIdx).KIN
-                        WW_BdWK.KousinSiji = CLS_D61_Prd.enmKouSiji.Upd
+                        WW_BdWK.KousinSiji = ProductionSlipStore.EditAction.Update
                         WW_Hd.Bd(WW_Bdwk_Idx) = WW_BdWK
                         Exit For
                     End If
                 Next
             Next
 
-            WW_Hd.KousinSiji = CLS_D61_Prd.enmKouSiji.Upd
+            WW_Hd.KousinSiji = ProductionSlipStore.EditAction.Update
             WW_FNC_RtnCode = m_clsPrd.UpdateOneDenpyo(WW_Hd,
                                                       WW_SvrDateTime,
                                                       False,

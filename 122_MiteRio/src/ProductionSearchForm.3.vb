@@ -8,7 +8,7 @@ Partial Public Class ProductionSearchForm
     ''' Visible columns may not shrink below 5 pixels, the same floor RestoreColWidth applies;
     ''' hidden columns are left alone.
     ''' </summary>
-    Private Sub spd1_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs) Handles spd1.ColumnWidthChanged
+    Private Sub spd1_ColumnWidthChanged(sender As Object, e As FarPoint.Win.Spread.ColumnWidthChangedEventArgs) Handles ProductSpread.ColumnWidthChanged
 
         With spd1_Main
 
@@ -28,7 +28,7 @@ Partial Public Class ProductionSearchForm
 
     End Sub
 
-    Private Sub spd1_KeyDown(sender As Object, e As KeyEventArgs) Handles spd1.KeyDown
+    Private Sub spd1_KeyDown(sender As Object, e As KeyEventArgs) Handles ProductSpread.KeyDown
 
         If e.KeyCode = Keys.Enter AndAlso btnSelect.Enabled Then
             ' Handled stops the grid from also acting on Enter; without btnSelect enabled, Enter

@@ -10,7 +10,7 @@ Imports System.Threading
 '　機能：汎用･定数宣言モジュール
 '　説明：
 ''************************************************************************************************
-Public Module MDL_LS03_Main
+Module MDL_LS03_Main
     Public Const C_MSGBOX_TITLE As String = "仕入明細表"
 
     Public Const C_PG_ID As String = "LS03"

@@ -2,9 +2,7 @@ Partial Public Class PurchaseDetailForm
     Inherits FRM_COM01_001
 
     ''リンク呼び出しモード
-    Private Const C_SIRINP_EXENAME As String = "FkHb_D31.exe"
 
-    Private Const C_KEIINP_EXENAME As String = "FkHb_D33.exe"
 
     Private m_cellList As New List(Of CellDefinitions.CellDef)
     ''' <summary>

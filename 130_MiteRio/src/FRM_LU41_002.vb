@@ -19,14 +19,14 @@ Public Class FRM_LU41_002
                 Exit Sub
             End If
             '詳細設定のタイトルを変更
-            If MDL_LU41_Main.m_Joken.ReportKind = CriteriaModule.eTyohyoType.Juni Then
+            If MDL_LU41_Main.m_Joken.ReportKind = CriteriaModule.ReportKindType.Juni Then
                 ' The placeholder in the designer title is replaced with the report kind's name.
                 Me.Text = Replace(Me.Text, "帳票種別", "順位表")
             Else
                 Me.Text = Replace(Me.Text, "帳票種別", "推移表")
             End If
             'フォーカス
-            If MDL_LU41_Main.m_Joken.ReportKind = CriteriaModule.eTyohyoType.Juni Then
+            If MDL_LU41_Main.m_Joken.ReportKind = CriteriaModule.ReportKindType.Juni Then
                 ' Focus starts on the checked rank option so that the arrow keys move within that
                 ' group.
                 If radJuni_JuniBest.Checked Then
@@ -214,7 +214,7 @@ Public Class FRM_LU41_002
             '** メイン処理 **
             With MDL_LU41_Main.m_Joken
                 '帳票によって各枠の表示状態を変更する必要がある
-                If .ReportKind = CriteriaModule.eTyohyoType.Juni Then
+                If .ReportKind = CriteriaModule.ReportKindType.Juni Then
                     '推移枠を消して、伸ばす
                     Me.pnlTudoJuni.Dock = DockStyle.Fill
                     Me.pnlTudoJuni.BorderStyle = BorderStyle.None
@@ -231,7 +231,7 @@ Public Class FRM_LU41_002
                         radJuni_JuniCd.Checked = True
                     End If
                     '自社出力
-                    If .SubJokenJuni.Jisya = CriteriaModule.JisyaSyuturyoku.Shown Then
+                    If .SubJokenJuni.BranchOutput = CriteriaModule.JisyaSyuturyoku.Shown Then
                         radJuni_JisyaAri.Checked = True
                     Else
                         radJuni_JisyaNasi.Checked = True
@@ -239,7 +239,7 @@ Public Class FRM_LU41_002
                     '上位件数
                     Me.txtJuni_Kensu.Value = .SubJokenJuni.TopKensu
                     '「その他」0場合は出力しない
-                    Me.chkJuni_Zero.Checked = .SubJokenJuni.Jogai_0
+                    Me.chkJuni_Zero.Checked = .SubJokenJuni.ExcludeZero
                 Else
                     '順位枠を消して、伸ばす
                     Me.pnlTudoJuni.Visible = False
@@ -254,7 +254,7 @@ Public Class FRM_LU41_002
                     ' lblTanRm.
                     Me.txtSuii_TokTanCd.CdCheck()
                     '自社出力
-                    If .SubJokenSuii.Jisya = CriteriaModule.JisyaSyuturyoku.Shown Then
+                    If .SubJokenSuii.BranchOutput = CriteriaModule.JisyaSyuturyoku.Shown Then
                         radSuii_JisyaAri.Checked = True
                     Else
                         radSuii_JisyaNasi.Checked = True
@@ -289,7 +289,7 @@ Public Class FRM_LU41_002
             With MDL_LU41_Main.m_Joken
                 ' Only the sub-criteria of the current report kind are written; the other kind's
                 ' values are left as they were.
-                If .ReportKind = CriteriaModule.eTyohyoType.Juni Then
+                If .ReportKind = CriteriaModule.ReportKindType.Juni Then
                     '順位ソート
                     If radJuni_JuniBest.Checked Then
                         .SubJokenJuni.SortCd = CriteriaModule.JuniSort.Best
@@ -302,22 +302,22 @@ Public Class FRM_LU41_002
                     End If
                     '自社出力
                     If radJuni_JisyaAri.Checked Then
-                        .SubJokenJuni.Jisya = CriteriaModule.JisyaSyuturyoku.Shown
+                        .SubJokenJuni.BranchOutput = CriteriaModule.JisyaSyuturyoku.Shown
                     Else
-                        .SubJokenJuni.Jisya = CriteriaModule.JisyaSyuturyoku.Nasi
+                        .SubJokenJuni.BranchOutput = CriteriaModule.JisyaSyuturyoku.Nasi
                     End If
                     '上位件数
                     .SubJokenJuni.TopKensu = txtJuni_Kensu.Value
                     '「その他」0場合は出力しない
-                    .SubJokenJuni.Jogai_0 = chkJuni_Zero.Checked
+                    .SubJokenJuni.ExcludeZero = chkJuni_Zero.Checked
                 Else
                     '得意先担当者
                     .SubJokenSuii.TokTanCd = txtSuii_TokTanCd.Text
                     '自社出力
                     If radSuii_JisyaAri.Checked Then
-                        .SubJokenSuii.Jisya = CriteriaModule.JisyaSyuturyoku.Shown
+                        .SubJokenSuii.BranchOutput = CriteriaModule.JisyaSyuturyoku.Shown
                     Else
-                        .SubJokenSuii.Jisya = CriteriaModule.JisyaSyuturyoku.Nasi
+                        .SubJokenSuii.BranchOutput = CriteriaModule.JisyaSyuturyoku.Nasi
                     End If
                     '金額がすべて０円の明細行は出力しない
                     .SubJokenSuii.Jogai_All0 = chkSuii_AllZero.Checked

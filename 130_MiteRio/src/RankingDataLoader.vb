@@ -1,5 +1,5 @@
 Imports System.Text
-Imports AppDatabase
+Imports MiteRio.FK01
 Imports RoundingUtil
 Imports MiteRio.CriteriaModule
 Imports MiteRio.MDL_LU41_Main
@@ -259,7 +259,7 @@ Module RankingDataLoader
 
                 sql.Append(" INNER JOIN M32_TOKSK AS TK ON ")
 
-                If .SubJokenJuni.Jisya = JisyaSyuturyoku.Nasi Then
+                If .SubJokenJuni.BranchOutput = JisyaSyuturyoku.Nasi Then
                     sql.Append(" TK.TOKSK_SYUBETU <> '1' AND ")
                 End If
 
@@ -291,8 +291,8 @@ Module RankingDataLoader
                     sql.Append(" (UH.DEN_YMD BETWEEN '" & SqlText(.SubJokenJuni.KikanFr_Zen) & "' AND '" & SqlText(.SubJokenJuni.KikanTo_Zen) & "') AND ")
                 End If
 
-                If .SubJokenJuni.DenJigyouCd <> "" Then
-                    sql.Append(" UH.JIGYOU_CD = '" & SqlText(.SubJokenJuni.DenJigyouCd) & "' AND ")
+                If .SubJokenJuni.SlipBusinessCode <> "" Then
+                    sql.Append(" UH.JIGYOU_CD = '" & SqlText(.SubJokenJuni.SlipBusinessCode) & "' AND ")
                 End If
 
                 sql.Append(" ##抜粋条件")
@@ -312,7 +312,7 @@ Module RankingDataLoader
             ' KAISYA_CD is unqualified here and refers to the master table, since the subqueries
             ' expose only GRP_CD and the totals. Comparing against a NULL TOUNEN value also drops
             ' master rows with no current sales.
-            If .SubJokenJuni.Jogai_0 = True Then
+            If .SubJokenJuni.ExcludeZero = True Then
                 sql.AppendLine("WHERE TOUNEN.KOUMOKU_SEL <> 0 AND KAISYA_CD ='" & SqlText(gstrKaiCd) & "' ")
             Else
                 sql.Append("WHERE KAISYA_CD ='" & SqlText(gstrKaiCd) & "' ")
@@ -479,7 +479,7 @@ Module RankingDataLoader
 
             sql.Append(" INNER JOIN M32_TOKSK AS TK ON ")
 
-            If .SubJokenJuni.Jisya = JisyaSyuturyoku.Nasi Then
+            If .SubJokenJuni.BranchOutput = JisyaSyuturyoku.Nasi Then
                 sql.Append(" TK.TOKSK_SYUBETU <> '1' AND ")
             End If
 
@@ -500,8 +500,8 @@ Module RankingDataLoader
 
             sql.Append(" (UH.DEN_YMD BETWEEN '" & SqlText(.SubJokenJuni.KikanFr_Zen) & "' AND '" & SqlText(.SubJokenJuni.KikanTo_Zen) & "') AND ")
 
-            If .SubJokenJuni.DenJigyouCd <> "" Then
-                sql.Append(" UH.JIGYOU_CD = '" & SqlText(.SubJokenJuni.DenJigyouCd) & "' AND ")
+            If .SubJokenJuni.SlipBusinessCode <> "" Then
+                sql.Append(" UH.JIGYOU_CD = '" & SqlText(.SubJokenJuni.SlipBusinessCode) & "' AND ")
             End If
 
             sql.Append(" ##抜粋条件")

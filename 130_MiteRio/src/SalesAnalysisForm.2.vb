@@ -153,7 +153,7 @@ Partial Public Class SalesAnalysisForm
             ' 伝票事業所コンボのセット
             Call FK04_SetCombo_Jigyou(True, strMsg, cboJigyou)
             ' 伝票事業所の設定
-            FK04_GetComboSelectIndex(cboJigyou, m_Joken.SubJokenJuni.DenJigyouCd, True, -1, 0)
+            FK04_GetComboSelectIndex(cboJigyou, m_Joken.SubJokenJuni.SlipBusinessCode, True, -1, 0)
 
         Catch ex As Exception
             Dim objStackTrace As New System.Diagnostics.StackTrace(0)

@@ -163,8 +163,8 @@ Partial Public Class SalesAnalysisForm
 
             ' The enum values are cast straight from the combo index, so the combo item order must
             ' match the ReportKindType and SyukeiTaisyo order.
-            m_Joken.Tyohyo = CType(cboTyohyo.SelectedIndex, ReportKindType)    ' 帳票種類
-            m_Joken.Syukei = CType(cboSyukei.SelectedIndex, SyukeiTaisyo)  ' 集計対象
+            m_Joken.ReportKind = CType(cboTyohyo.SelectedIndex, ReportKindType)    ' 帳票種類
+            m_Joken.Aggregation = CType(cboSyukei.SelectedIndex, SyukeiTaisyo)  ' 集計対象
             frm = New FRM_LU41_002()
             ' Closing the detail dialog without OK does not refresh the list.
             If frm.ShowDialog(Me) <> DialogResult.OK Then
@@ -508,24 +508,24 @@ Partial Public Class SalesAnalysisForm
 
         Try
 
-            m_Joken.Tyohyo = ReportKindType.Juni                            ' 帳票種類
+            m_Joken.ReportKind = ReportKindType.Juni                            ' 帳票種類
             m_Joken.KikanFr = Trim(txtKikanFr.Text)                         ' 開始
             m_Joken.KikanTo = Trim(txtKikanTo.Text)                         ' 終了
             ' The combo index must follow the SyukeiTaisyo order.
-            m_Joken.Syukei = CType(cboSyukei.SelectedIndex, SyukeiTaisyo)   ' 集計対象
-            m_Joken.SubJokenJuni.DenJigyouCd = CStr(cboJigyou.SelectedItem.Tag)   ' 事業所
+            m_Joken.Aggregation = CType(cboSyukei.SelectedIndex, SyukeiTaisyo)   ' 集計対象
+            m_Joken.SubJokenJuni.SlipBusinessCode = CStr(cboJigyou.SelectedItem.Tag)   ' 事業所
 
             ' The filter code goes into a different condition field for each target. Toksk and
             ' Sequence share the customer classification. Other targets ignore it.
-            Select Case m_Joken.Syukei
+            Select Case m_Joken.Aggregation
                 Case SyukeiTaisyo.Toksk, SyukeiTaisyo.Sequence
-                    m_Joken.TokskBnrCd1 = txtBassui.Text
+                    m_Joken.CustomerCodeFrom = txtBassui.Text
                 Case SyukeiTaisyo.Product
-                    m_Joken.HinBnrCd1 = txtBassui.Text
+                    m_Joken.ProductCodeFrom = txtBassui.Text
                 Case SyukeiTaisyo.Tanto
                     m_Joken.BukaCd = txtBassui.Text
                 Case SyukeiTaisyo.Buka
-                    m_Joken.JigyouCd = txtBassui.Text
+                    m_Joken.BusinessCode = txtBassui.Text
             End Select
 
             ' Gross profit wins over volume, and sales is the fallback when neither is checked.
@@ -589,25 +589,25 @@ Partial Public Class SalesAnalysisForm
 
         Try
 
-            m_Joken.Tyohyo = ReportKindType.Series                          ' 帳票種類
+            m_Joken.ReportKind = ReportKindType.Series                          ' 帳票種類
             ' The trend period is picked as a month. Appending "01" makes a first-of-month YMD
             ' string, which is what Com06_ToDate and the yyyyMMdd comparisons in the loop below
             ' expect.
             m_Joken.KikanFr = Trim(txtKikanFr.Text) & "01"                  ' 開始
             m_Joken.KikanTo = Trim(txtKikanTo.Text) & "01"                  ' 終了
-            m_Joken.Syukei = CType(cboSyukei.SelectedIndex, SyukeiTaisyo)   ' 集計対象
+            m_Joken.Aggregation = CType(cboSyukei.SelectedIndex, SyukeiTaisyo)   ' 集計対象
             m_Joken.SubJokenSuii.SortType = CInt(cboSort.SelectedItem.Tag)  ' 表示順（ソートType）
-            m_Joken.SubJokenSuii.DenJigyouCd = CStr(cboJigyou.SelectedItem.Tag)   ' 事業所
+            m_Joken.SubJokenSuii.SlipBusinessCode = CStr(cboJigyou.SelectedItem.Tag)   ' 事業所
 
-            Select Case m_Joken.Syukei
+            Select Case m_Joken.Aggregation
                 Case SyukeiTaisyo.Toksk, SyukeiTaisyo.Sequence
-                    m_Joken.TokskBnrCd1 = txtBassui.Text
+                    m_Joken.CustomerCodeFrom = txtBassui.Text
                 Case SyukeiTaisyo.Product
-                    m_Joken.HinBnrCd1 = txtBassui.Text
+                    m_Joken.ProductCodeFrom = txtBassui.Text
                 Case SyukeiTaisyo.Tanto
                     m_Joken.BukaCd = txtBassui.Text
                 Case SyukeiTaisyo.Buka
-                    m_Joken.JigyouCd = txtBassui.Text
+                    m_Joken.BusinessCode = txtBassui.Text
             End Select
 
             m_Joken.SubJokenSuii.KoumokuUri = chkUri.Checked                ' 項目（売上）

@@ -2,7 +2,7 @@ Imports System.IO
 Imports FarPoint.Win.Spread.CellType
 Imports System.Data.SqlClient
 
-Imports FncKyo = AppDatabase
+Imports FncKyo = MiteRio.FK01
 
 Partial Public Class SalesAnalysisForm
     Inherits FRM_COM01_001
@@ -42,7 +42,7 @@ Partial Public Class SalesAnalysisForm
                 .Columns(3).Visible = False
 
                 '集計対象
-                Select Case MDL_LU41_Main.m_Joken.Syukei
+                Select Case MDL_LU41_Main.m_Joken.Aggregation
                     Case SyukeiTaisyo.Toksk
                         .ColumnHeader.Cells(0, 1).Text = "得意先コード"
                         .ColumnHeader.Cells(0, 2).Text = "得意先略名"
@@ -216,7 +216,7 @@ Partial Public Class SalesAnalysisForm
                     .Columns(4).Visible = False
                     .Columns(6).Visible = False
                     '集計対象
-                    Select Case MDL_LU41_Main.m_Joken.Syukei
+                    Select Case MDL_LU41_Main.m_Joken.Aggregation
                         Case SyukeiTaisyo.Toksk
                             .ColumnHeader.Cells(0, 2).Text = "得意先コード"
                             .ColumnHeader.Cells(0, 3).Text = "得意先略名"
@@ -507,8 +507,8 @@ Partial Public Class SalesAnalysisForm
             ' The default file name depends on report type and aggregation target. It is also
             ' written to the operation log before the dialog opens, so cancelled exports are
             ' logged too.
-            If MDL_LU41_Main.m_Joken.Tyohyo = CHouhou.Juni Then
-                Select Case MDL_LU41_Main.m_Joken.Syukei
+            If MDL_LU41_Main.m_Joken.ReportKind = ReportKindType.Juni Then
+                Select Case MDL_LU41_Main.m_Joken.Aggregation
                     Case CriteriaModule.SyukeiTaisyo.Toksk
                         sfd.FileName = "得意先別売上順位表"
                     Case CriteriaModule.SyukeiTaisyo.Sequence
@@ -525,7 +525,7 @@ Partial Public Class SalesAnalysisForm
                         sfd.FileName = "事業所別売上順位表"
                 End Select
             Else
-                Select Case MDL_LU41_Main.m_Joken.Syukei
+                Select Case MDL_LU41_Main.m_Joken.Aggregation
                     Case CriteriaModule.SyukeiTaisyo.Toksk
                         sfd.FileName = "得意先別売上推移表"
                     Case CriteriaModule.SyukeiTaisyo.Sequence
@@ -591,7 +591,7 @@ Partial Public Class SalesAnalysisForm
 
             ' Only the ranking export writes the two chart images to the temp folder. The trend
             ' export writes none.
-            If MDL_LU41_Main.m_Joken.Tyohyo = CHouhou.Juni Then
+            If MDL_LU41_Main.m_Joken.ReportKind = ReportKindType.Juni Then
                 'グラフ用jpeg
                 chrtMain.SaveImage(FncKyo.gstrMyTmpDirNm & "\chartMain.JPG", System.Windows.Forms.DataVisualization.Charting.ChartImageFormat.Jpeg)
                 chrtShare.SaveImage(FncKyo.gstrMyTmpDirNm & "\chrtShare.JPG", System.Windows.Forms.DataVisualization.Charting.ChartImageFormat.Jpeg)

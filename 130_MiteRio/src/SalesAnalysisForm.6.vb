@@ -209,7 +209,7 @@ Partial Public Class SalesAnalysisForm
             ' tooltips show that column name.
             e.Text = _
             String.Format( _
-            "{0}({1}) : {2}", e.HitTestResult.Series.Name, dp.AxisLabel, ToCurrency(dp.YValues(0)))
+            "{0}({1}) : {2}", e.HitTestResult.Series.Name, dp.AxisLabel, ToCurrency(CDec(dp.YValues(0))))
 
         End If
     End Sub
@@ -268,7 +268,7 @@ Partial Public Class SalesAnalysisForm
 
             '抽出単位のタイトルをシート名、タイトルに使用する
             Dim strSyukeiTyp As String     '抽出単位タイトル
-            Select Case m_Joken.Syukei
+            Select Case m_Joken.Aggregation
                 Case SyukeiTaisyo.Sequence
                     strSyukeiTyp = "請 求 先 別"
                 Case SyukeiTaisyo.Product
@@ -379,7 +379,7 @@ Partial Public Class SalesAnalysisForm
             End With
 
             '得意先、仕入先集計の場合は品目規格の表示を削除する、
-            If m_Joken.Syukei <> SyukeiTaisyo.Product Then
+            If m_Joken.Aggregation <> SyukeiTaisyo.Product Then
                 ' Column positions above assume the 11-column layout with E holding KIKAKU. Only
                 ' product totals keep it. For all other kinds it is removed after writing, and
                 ' columns F to K shift left.

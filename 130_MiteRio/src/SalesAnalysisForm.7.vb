@@ -190,7 +190,7 @@ Partial Public Class SalesAnalysisForm
 
                 'タイトル
                 Dim strTitle As String
-                Select Case m_Joken.Syukei
+                Select Case m_Joken.Aggregation
                     Case CriteriaModule.SyukeiTaisyo.Sequence
                         strTitle = "親 得 意 先 別"
                     Case CriteriaModule.SyukeiTaisyo.Product
@@ -230,7 +230,7 @@ Partial Public Class SalesAnalysisForm
                 '集計対象
 
                 'ブレークキーのタイトル(Row=7)
-                Select Case m_Joken.Syukei
+                Select Case m_Joken.Aggregation
                     ' There is no Case Else here, so for any other grouping C7 and D7 keep the
                     ' template's text.
                     Case CriteriaModule.SyukeiTaisyo.Toksk,
@@ -484,9 +484,9 @@ CheckRet:
             ' Exclusion is off only when the key is read and equals "0". A missing key or any
             ' other value keeps it on.
             If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Juni_Jogai_0", strGet) = 0 And strGet = "0" Then
-                m_Joken.SubJokenJuni.Jogai_0 = False
+                m_Joken.SubJokenJuni.ExcludeZero = False
             Else
-                m_Joken.SubJokenJuni.Jogai_0 = True
+                m_Joken.SubJokenJuni.ExcludeZero = True
             End If
 
             If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "Suii_Jogai_All0", strGet) = 0 And strGet = "0" Then
@@ -529,7 +529,7 @@ CheckRet:
 
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Juni_TopKensu", m_Joken.SubJokenJuni.TopKensu)
             ' Written as "1" or "0" to match the rule ReadIni uses.
-            If m_Joken.SubJokenJuni.Jogai_0 = True Then
+            If m_Joken.SubJokenJuni.ExcludeZero = True Then
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Juni_Jogai_0", "1")
             Else
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "Juni_Jogai_0", "0")

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports AppDatabase
+Imports MiteRio.FK01
 
 Module SuiiReportBuilder
 
@@ -126,7 +126,7 @@ Module SuiiReportBuilder
             End If
 
             '分類ごとにテーブルを分割
-            If m_Joken.SubJokenSuii.SortType <> SuiiSortType.NaNasi Then
+            If m_Joken.SubJokenSuii.SortType <> SuiiSortType.ByCodeOrder Then
 
                 ' Sentinel that must not equal any real BNR_CD, so the first row always opens a
                 ' new group.
@@ -221,7 +221,7 @@ ExitX:
      ) As Integer
 
         ' Loads one row per code, section and item with no amounts yet, then adds the text columns
-        ' that later steps fill. m_Joken.Syukei chooses the query, and that query fixes the row
+        ' that later steps fill. m_Joken.Aggregation chooses the query, and that query fixes the row
         ' order and the grouping key in BNR_CD.
         Const THIS_FUNCTION_NAME As String = "LU41_GetMainList"
         Dim str_SQL As String = ""
@@ -232,7 +232,7 @@ ExitX:
 
             PO_ErrMsg = ""
 
-            Select Case m_Joken.Syukei
+            Select Case m_Joken.Aggregation
 
                 Case SyukeiTaisyo.Toksk
                     '"得意先"
@@ -603,7 +603,7 @@ ExitX:
                     PO_ds.Tables(i_Column).ImportRow(dtWk.Rows(i_RowIdxGoukei))
                     ' Without grouping there is only one table, so its subtotal already covers
                     ' everything and no 会社計 table is built.
-                    If m_Joken.SubJokenSuii.SortType <> SuiiSortType.NaNasi Then
+                    If m_Joken.SubJokenSuii.SortType <> SuiiSortType.ByCodeOrder Then
                         dtGoukei.ImportRow(dtWk.Rows(i_RowIdxGoukei))
                     End If
 
@@ -612,7 +612,7 @@ ExitX:
             Next i_Column
 
             '全社集計-----------------------
-            If m_Joken.SubJokenSuii.SortType <> SuiiSortType.NaNasi Then
+            If m_Joken.SubJokenSuii.SortType <> SuiiSortType.ByCodeOrder Then
 
                 '全社計のコードを設定
                 For i_RowIdxGoukei = 0 To dtGoukei.Rows.Count - 1
@@ -853,8 +853,8 @@ ExitX:
                     sbSqlSelect.Append("WHERE ")
 
                     '得意先分類コード
-                    If m_Joken.TokskBnrCd1 <> "" Then
-                        sbSqlSelect.Append(" M.TOKSK_BNR_CD1 ='" & SqlStr(m_Joken.TokskBnrCd1) & "' AND ")
+                    If m_Joken.CustomerCodeFrom <> "" Then
+                        sbSqlSelect.Append(" M.TOKSK_BNR_CD1 ='" & SqlStr(m_Joken.CustomerCodeFrom) & "' AND ")
                     End If
 
                     '営業担当者コード
@@ -863,7 +863,7 @@ ExitX:
                     End If
 
                     '自社
-                    If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+                    If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
                         sbSqlSelect.Append(" M.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
                     End If
 
@@ -985,8 +985,8 @@ ExitX:
                     sbSqlSelect.Append("WHERE ")
 
                     '得意先分類コード
-                    If m_Joken.TokskBnrCd1 <> "" Then
-                        sbSqlSelect.Append(" M.TOKSK_BNR_CD1 ='" & SqlStr(m_Joken.TokskBnrCd1) & "' AND ")
+                    If m_Joken.CustomerCodeFrom <> "" Then
+                        sbSqlSelect.Append(" M.TOKSK_BNR_CD1 ='" & SqlStr(m_Joken.CustomerCodeFrom) & "' AND ")
                     End If
 
                     '営業担当者コード
@@ -995,7 +995,7 @@ ExitX:
                     End If
 
                     '自社
-                    If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+                    If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
                         sbSqlSelect.Append(" M.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
                     End If
 
@@ -1104,8 +1104,8 @@ ExitX:
 
 
                     '品番分類1コード
-                    If m_Joken.HinBnrCd1 <> "" Then
-                        sbSqlSelect.Append(" M.HIN_BNR_CD1 ='" & SqlStr(m_Joken.HinBnrCd1) & "' AND ")
+                    If m_Joken.ProductCodeFrom <> "" Then
+                        sbSqlSelect.Append(" M.HIN_BNR_CD1 ='" & SqlStr(m_Joken.ProductCodeFrom) & "' AND ")
                     End If
 
                     ' 会社コード
@@ -1415,8 +1415,8 @@ ExitX:
 
 
                     '事業所コード
-                    If m_Joken.JigyouCd <> "" Then
-                        sbSqlSelect.Append(" M.JIGYOU_CD ='" & SqlStr(m_Joken.JigyouCd) & "' AND ")
+                    If m_Joken.BusinessCode <> "" Then
+                        sbSqlSelect.Append(" M.JIGYOU_CD ='" & SqlStr(m_Joken.BusinessCode) & "' AND ")
                     End If
 
                     '  会社コード
@@ -1596,7 +1596,7 @@ ExitX:
             Dim str_Kikan As String
             Dim str_Cd As String
 
-            Select Case m_Joken.Syukei
+            Select Case m_Joken.Aggregation
 
                 Case SyukeiTaisyo.Toksk
                     '"得意先"
@@ -1765,13 +1765,13 @@ ExitX:
 
 
         '伝票事業所
-        If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.DenJigyouCd) & "' AND ")
+        If m_Joken.SubJokenSuii.SlipBusinessCode <> "" Then
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.SlipBusinessCode) & "' AND ")
         End If
 
         '得意先分類コード
-        If m_Joken.TokskBnrCd1 <> "" Then
-            sbSql.Append(" TK.TOKSK_BNR_CD1 = '" & SqlStr(m_Joken.TokskBnrCd1) & "' AND ")
+        If m_Joken.CustomerCodeFrom <> "" Then
+            sbSql.Append(" TK.TOKSK_BNR_CD1 = '" & SqlStr(m_Joken.CustomerCodeFrom) & "' AND ")
         End If
 
         '営業担当者コード
@@ -1780,7 +1780,7 @@ ExitX:
         End If
 
         '自社
-        If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+        If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
             sbSql.Append(" TK.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
         End If
 
@@ -1849,13 +1849,13 @@ ExitX:
 
 
         '伝票事業所
-        If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.DenJigyouCd) & "' AND ")
+        If m_Joken.SubJokenSuii.SlipBusinessCode <> "" Then
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.SlipBusinessCode) & "' AND ")
         End If
 
         '得意先分類コード
-        If m_Joken.TokskBnrCd1 <> "" Then
-            sbSql.Append(" TK.TOKSK_BNR_CD1 = '" & SqlStr(m_Joken.TokskBnrCd1) & "' AND ")
+        If m_Joken.CustomerCodeFrom <> "" Then
+            sbSql.Append(" TK.TOKSK_BNR_CD1 = '" & SqlStr(m_Joken.CustomerCodeFrom) & "' AND ")
         End If
 
         '営業担当者コード
@@ -1864,7 +1864,7 @@ ExitX:
         End If
 
         '自社
-        If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+        If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
             sbSql.Append(" TK.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
         End If
 
@@ -1931,13 +1931,13 @@ ExitX:
                                         & SqlStr(PI_MonSimYmdTo) & "') AND ")
 
         '伝票事業所
-        If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.DenJigyouCd) & "' AND ")
+        If m_Joken.SubJokenSuii.SlipBusinessCode <> "" Then
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.SlipBusinessCode) & "' AND ")
         End If
 
         '品番分類１コード
-        If m_Joken.HinBnrCd1 <> "" Then
-            sbSql.Append(" HN.HIN_BNR_CD1 = '" & SqlStr(m_Joken.HinBnrCd1) & "' AND ")
+        If m_Joken.ProductCodeFrom <> "" Then
+            sbSql.Append(" HN.HIN_BNR_CD1 = '" & SqlStr(m_Joken.ProductCodeFrom) & "' AND ")
         End If
 
         '営業担当者コード
@@ -1946,7 +1946,7 @@ ExitX:
         End If
 
         '自社
-        If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+        If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
             sbSql.Append(" TK.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
         End If
 
@@ -2012,8 +2012,8 @@ ExitX:
                                         & SqlStr(PI_MonSimYmdTo) & "') AND ")
 
         '伝票事業所
-        If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.DenJigyouCd) & "' AND ")
+        If m_Joken.SubJokenSuii.SlipBusinessCode <> "" Then
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.SlipBusinessCode) & "' AND ")
         End If
 
         '営業担当者コード
@@ -2022,7 +2022,7 @@ ExitX:
         End If
 
         '自社
-        If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+        If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
             sbSql.Append(" TK.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
         End If
 
@@ -2088,8 +2088,8 @@ ExitX:
 
 
         '伝票事業所
-        If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.DenJigyouCd) & "' AND ")
+        If m_Joken.SubJokenSuii.SlipBusinessCode <> "" Then
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.SlipBusinessCode) & "' AND ")
         End If
 
         '部門コード
@@ -2103,7 +2103,7 @@ ExitX:
         End If
 
         '自社
-        If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+        If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
             sbSql.Append(" TK.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
         End If
 
@@ -2168,15 +2168,15 @@ ExitX:
 
 
         '伝票事業所
-        If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.DenJigyouCd) & "' AND ")
+        If m_Joken.SubJokenSuii.SlipBusinessCode <> "" Then
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.SlipBusinessCode) & "' AND ")
         End If
 
         '事業所コード
-        If m_Joken.JigyouCd <> "" Then
+        If m_Joken.BusinessCode <> "" Then
             ' This and the DenJigyouCd condition both test UH.JIGYOU_CD. With both set, only equal
             ' values return rows.
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.JigyouCd) & "' AND ")
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.BusinessCode) & "' AND ")
         End If
 
         '営業担当者コード
@@ -2185,7 +2185,7 @@ ExitX:
         End If
 
         '自社
-        If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+        If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
             sbSql.Append(" TK.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
         End If
 
@@ -2250,8 +2250,8 @@ ExitX:
 
 
         '伝票事業所
-        If m_Joken.SubJokenSuii.DenJigyouCd <> "" Then
-            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.DenJigyouCd) & "' AND ")
+        If m_Joken.SubJokenSuii.SlipBusinessCode <> "" Then
+            sbSql.Append(" UH.JIGYOU_CD = '" & SqlStr(m_Joken.SubJokenSuii.SlipBusinessCode) & "' AND ")
         End If
 
         '営業担当者コード
@@ -2260,7 +2260,7 @@ ExitX:
         End If
 
         '自社
-        If m_Joken.SubJokenSuii.Jisya = JisyaSyuturyoku.Nasi Then
+        If m_Joken.SubJokenSuii.BranchOutput = JisyaSyuturyoku.Nasi Then
             sbSql.Append(" TK.TOKSK_SYUBETU <> '" & CStr(1) & "' AND ")
         End If
 
@@ -2311,7 +2311,7 @@ ExitX:
             Dim str_Kikan As String
             Dim str_Cd As String
 
-            Select Case m_Joken.Syukei
+            Select Case m_Joken.Aggregation
 
                 Case SyukeiTaisyo.Toksk
                     '"得意先"

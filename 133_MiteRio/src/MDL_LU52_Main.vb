@@ -51,7 +51,7 @@ Module MDL_LU52_Main
 
 
     ''' <summary>共通関数で利用する共通DBクラス </summary>
-    Public ReadOnly Property MyDbManager() As DatabaseConnection
+    Public ReadOnly Property MyDbManager() As Com01
         Get
             Return FK01.gcnnMain
         End Get

@@ -56,10 +56,10 @@ Module MDL_M52_Main
     Public m_listKazeiSir As New List(Of MstDef.gtypValList)   'リスト
     Public m_listSiyoKbn As New List(Of MstDef.gtypValList)   'リスト
 
-    Public _product As ProductData
-    Public _taxRate As TaxRateClass                              ' 課税区分マスタ
+    Public _product As CLS_M52_Hin
+    Public _taxRate As CLS_M01_Kazei                              ' 課税区分マスタ
     Public m_clsSouko As CLS_M50_Souko
-    Public _productBanner As ProductBannerClass
+    Public _productBanner As ProductClassRepository
 
     ' 権限
     Public m_kengenHyj As Boolean

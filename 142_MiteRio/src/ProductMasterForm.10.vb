@@ -157,7 +157,7 @@ Partial Public Class ProductMasterForm
         Dim WW_ERR_COL As Integer = -1
 
         'データ一覧用
-        Dim WW_HIN_ListTbl As New List(Of ProductData.ProductRecord)
+        Dim WW_HIN_ListTbl As New List(Of CLS_M52_Hin.gtypHin)
 
         'コード重複用
         Dim WW_OK_FLAG As Boolean
@@ -409,7 +409,7 @@ Partial Public Class ProductMasterForm
         Dim WW_RtnSW As Integer
 
         'データ一覧用
-        Dim WW_HIN_ListTbl As New List(Of ProductData.ProductRecord)
+        Dim WW_HIN_ListTbl As New List(Of CLS_M52_Hin.gtypHin)
 
         ' As in the list check, every early exit returns -255.
         FncErrCheckKobetu = -255

@@ -10,8 +10,8 @@ Partial Public Class ProductMasterForm
     Private Function KousinHin() As Integer
         Dim strErrMsg As String = "" 'エラーメッセージ
         Dim intRow As Integer    '行カウンタ
-        Dim ary_Write As New List(Of ProductData.ProductRecord) '書き込みデータ
-        Dim strHin As ProductData.ProductRecord = Nothing
+        Dim ary_Write As New List(Of CLS_M52_Hin.gtypHin) '書き込みデータ
+        Dim strHin As CLS_M52_Hin.gtypHin = Nothing
         ' The result stays at -255 unless HinWriteList succeeds. Errors are shown inside this
         ' method, so the caller only needs to check the return value.
         KousinHin = -255
@@ -350,11 +350,11 @@ Partial Public Class ProductMasterForm
     ''' <summary>商品マスタオブジェクトを使用して、リストに含まれる内容をすべて更新・追加・削除する</summary>
     ''' <param name="PI_WriteData">[Set] Writeする値</param>
     ''' <param name="PO_ErrMsg">[Get] エラーメッセージ</param>
-    Private Function HinWriteList(ByRef PI_WriteData As List(Of ProductData.ProductRecord), ByRef PO_ErrMsg As String) As Integer
+    Private Function HinWriteList(ByRef PI_WriteData As List(Of CLS_M52_Hin.gtypHin), ByRef PO_ErrMsg As String) As Integer
         Dim blnTrans As Boolean 'トランザクション開始フラグ
         Dim intCnt As Integer   'Forカウンター
         Dim intRtn As Integer   '関数戻り値
-        Dim objHin As ProductData.ProductRecord   'Write対象１レコード分
+        Dim objHin As CLS_M52_Hin.gtypHin   'Write対象１レコード分
 
         ' Returns 0 on success or when there is nothing to write, and -255 otherwise. On failure
         ' PO_ErrMsg carries the message and the caller shows it.

@@ -13,7 +13,7 @@ Partial Public Class ProductMasterForm
     '================================================================================
     Private Sub KobetuInitContorl()
 
-        Dim typHin As New ProductData.ProductRecord
+        Dim typHin As New CLS_M52_Hin.gtypHin
 
         ' The mode label is prepared as "new" but stays hidden until a code passes validation.
         lblMode.Text = "新規"

@@ -131,8 +131,8 @@ Partial Public Class ProductMasterForm
             If radLotFl_Normal.Checked Then
                 ' A freshly initialised record supplies the default GENKA_HOU and TANA_HOU to
                 ' restore once the lot-only costing is hidden again.
-                Dim hin As ProductData.ProductRecord
-                hin = New ProductData.ProductRecord
+                Dim hin As CLS_M52_Hin.gtypHin
+                hin = New CLS_M52_Hin.gtypHin
                 hin.Initialize(True)
                 cboZaikoYouhi.Enabled = True
                 Me.chkSyokeihiFl.Enabled = True
@@ -239,7 +239,7 @@ Partial Public Class ProductMasterForm
 
         Dim wList As MstDef.gtypValList
         Dim i As Integer
-        Dim lstKazeiMst As New List(Of TaxRateClass.gtypKazeiHd)
+        Dim lstKazeiMst As New List(Of CLS_M01_Kazei.gtypKazeiHd)
         Dim strErrInfo As String = ""
         Dim cboDmy As New Ctl_GcColorCombo
 

@@ -55,17 +55,17 @@ Partial Public Class ProductMasterForm
             'クラス変数にオブジェクトを設定する
 
             '商品マスタを操作するためのオブジェクト
-            _product = New ProductData(FK01.gcnnMain)
+            _product = New CLS_M52_Hin(FK01.gcnnMain)
             '課税区分を操作するためのオブジェクト
-            _taxRate = New TaxRateClass(FK01.gcnnMain)
+            _taxRate = New CLS_M01_Kazei(FK01.gcnnMain)
             '倉庫マスタを操作するためのオブジェクト
             m_clsSouko = New CLS_M50_Souko(FK01.gcnnMain)
             '品番枝番マスタを操作するためのオブジェクト
-            _productBanner = New ProductBannerClass(FK01.gcnnMain)
+            _productBanner = New ProductClassRepository(FK01.gcnnMain)
 
             '------------------------------------------------------------------------------------------------------------
             '商品マスタ全一覧格納用（通信毎に都度設定）
-            m_hinData = New List(Of ProductData.ProductRecord)
+            m_hinData = New List(Of CLS_M52_Hin.gtypHin)
 
 
             '------------------------------------------------------------------------------------------------------------

@@ -500,7 +500,7 @@ Partial Public Class ProductMasterForm
                             Else
                                 SpdComm.SetCellState(spdMaster_Sheet1, m_curRow, 12, SpdComm.genmCellState.Editable_NoSkip)
                                 Dim strCode As String
-                                Dim ts As New ProductData.ProductRecord
+                                Dim ts As New CLS_M52_Hin.gtypHin
                                 ts.Initialize(True)
                                 strCode = CStr(ts.GENKA_HOU)
                                 spdMaster_Sheet1.Cells(m_curRow, 19).Text = strCode

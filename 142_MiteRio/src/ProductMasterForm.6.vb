@@ -78,7 +78,7 @@ Partial Public Class ProductMasterForm
 		' Stays -255 unless every step reaches the assignment of 0, or the permission check exits
 		' early.
 		Dim intRet As Integer = -255
-        Dim typHin As ProductData.ProductRecord
+        Dim typHin As CLS_M52_Hin.gtypHin
 
 		Try
 

@@ -496,12 +496,12 @@ Partial Public Class ProductMasterForm
                 .SoukoCd = Me.txtFindSoukoCd.Text
 
                 If Me.chkFindZaikoYou.Checked = True And Me.chkFindZaikoHi.Checked = True Then
-                    .ZaikoYouhi = ProductData.enmFindZaikoYouhi.All
+                    .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.All
                 Else
                     If Me.chkFindZaikoYou.Checked = True Then
-                        .ZaikoYouhi = ProductData.enmFindZaikoYouhi.Need
+                        .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.Need
                     ElseIf Me.chkFindZaikoHi.Checked = True Then
-                        .ZaikoYouhi = ProductData.enmFindZaikoYouhi.NotNeed
+                        .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.NotNeed
                     End If
                 End If
 
@@ -527,12 +527,12 @@ Partial Public Class ProductMasterForm
                 End If
 
                 If Me.chkFindLotFl_Normal.Checked = True And Me.chkFindLotFl_Lot.Checked = True Then
-                    .LotFl = ProductData.enmFindLotFl.All
+                    .LotFl = CLS_M52_Hin.enmFindLotFl.All
                 Else
                     If Me.chkFindLotFl_Normal.Checked = True Then
-                        .LotFl = ProductData.enmFindLotFl.Normal
+                        .LotFl = CLS_M52_Hin.enmFindLotFl.Normal
                     ElseIf Me.chkFindLotFl_Lot.Checked = True Then
-                        .LotFl = ProductData.enmFindLotFl.Lot
+                        .LotFl = CLS_M52_Hin.enmFindLotFl.Lot
                     End If
                 End If
 

@@ -38,7 +38,7 @@ Partial Public Class ProductMasterForm
     ''' This list starts as Nothing, so any code that reads it before the first load must check for
     ''' that.
     ''' </summary>
-    Private m_hinData As List(Of ProductData.ProductRecord)
+    Private m_hinData As List(Of CLS_M52_Hin.gtypHin)
     Private m_grpSyosaiHeight As Integer
 
     ''' <summary>

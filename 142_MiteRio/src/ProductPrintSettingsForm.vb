@@ -126,7 +126,7 @@ Public Class ProductPrintSettingsForm
     '************************************************************************************************
     Protected Sub ReportPrint(PI_IsPreview As Boolean)
         Dim strMsg As String = ""
-        Dim dtHin As List(Of ProductData.ProductRecord)
+        Dim dtHin As List(Of CLS_M52_Hin.gtypHin)
 
         Dim rowNum As Integer
         Dim pageNum As Integer
@@ -148,7 +148,7 @@ Public Class ProductPrintSettingsForm
             SetJoken()
             'SQL発行～データ取得
             '------------------------------------------------------------------------------------------------------------------
-            dtHin = New List(Of ProductData.ProductRecord)
+            dtHin = New List(Of CLS_M52_Hin.gtypHin)
             ret = _product.GetHin(dtHin, strMsg)
             ' A negative result ends silently unless GetHin put text into strMsg.
             If ret < 0 Then Exit Sub

@@ -1572,7 +1572,7 @@ Public Class FRM_M63_001
                             '変更行で請求残高が0でない行
 
                             '請求残高日の日
-                            strW = Right(Com06_DDto99(Trim(.Cells(lngC, enmCol.StSeznYmd).Text.Replace("/", ""))), 2)
+                            strW = Strings.Right(Com06_DDto99(Trim(.Cells(lngC, enmCol.StSeznYmd).Text.Replace("/", ""))), 2)
 
                             '締日１（常に設定）、締日２、３との日付を同じにするか?
                             strK = Trim(.Cells(lngC, enmCol.SimeBi_1).Text)

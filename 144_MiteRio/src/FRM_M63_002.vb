@@ -72,7 +72,7 @@ Public Class FRM_M63_002
 
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
         Dim wkMsgErr As String = ""
-        Dim frm As FRM_FK09_001 = Nothing
+        Dim frm As MasterOutputForm = Nothing
         Dim wkResult As Integer
         Try
             '設定名の入ったExcelファイルをオープンする
@@ -85,9 +85,9 @@ Public Class FRM_M63_002
             ' This handler serves both buttons and tells them apart by control name, so renaming
             ' btnExcel silently routes it to text output.
             If CType(sender, Control).Name = "btnExcel" Then
-                frm = New FRM_FK09_001(defMstOutListType.Excel, "請求先残高登録")
+                frm = New MasterOutputForm(defMstOutListType.Excel, "請求先残高登録")
             Else
-                frm = New FRM_FK09_001(defMstOutListType.Text, "請求先残高登録")
+                frm = New MasterOutputForm(defMstOutListType.Text, "請求先残高登録")
             End If
             ' The picker shows this list and returns the chosen columns in m_SelCol, which drive
             ' both exports.
@@ -117,7 +117,7 @@ Public Class FRM_M63_002
                     'テキスト
                     '操作履歴
                     FK01_WriteOpeLog("テキスト", "請求先コード: " & txtSeqskCdFrom.Text & " ～ " & txtSeqskCdTo.Text)
-                    wkResult = MakeTxt(frm.m_SelCol, frm.m_FileName, frm.m_ColTitle, frm.m_Kugiri, frm.m_Kakomi, wkMsgErr)
+                    wkResult = MakeTxt(frm.m_SelCol, frm.m_FileName, frm.m_ColTitle, frm.Delimiter, frm.m_Kakomi, wkMsgErr)
                     If wkResult < 0 Then
                         Exit Try         'エラー
                     End If
@@ -240,12 +240,12 @@ Public Class FRM_M63_002
 
             'データセット取得
             If chkTokskNomi.Checked = False Then
-                ' With the checkbox set, cClsTokskZan2 is used instead so only customers that are
+                ' With the checkbox set, OnlyToksk is used instead so only customers that are
                 ' no longer billing parties are listed.
-                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.cClsTokskZan, _
+                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.OnlySeqsk, _
                                                    myDs, "", PO_ErrMsg)
             Else
-                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.cClsTokskZan2, _
+                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.OnlyToksk, _
                                                    myDs, "", PO_ErrMsg)
             End If
 
@@ -403,10 +403,10 @@ Public Class FRM_M63_002
 
             'データセット取得                   
             If chkTokskNomi.Checked = False Then
-                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.cClsTokskZan,
+                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.OnlySeqsk,
                                                    myDs, "", PO_ErrMsg)
             Else
-                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.cClsTokskZan2,
+                wkZandNum = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, CLS_M32_Toksk.enmTokskType.OnlyToksk,
                                                    myDs, "", PO_ErrMsg)
             End If
             ' Same return-code rule as the text export: 15 is "no rows", and a negative value

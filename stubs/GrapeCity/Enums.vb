@@ -282,4 +282,9 @@ Namespace GrapeCity.Win.Editors
         InsertAction
     End Enum
 
+    ''' <summary>How a month field shows its value (WholeDigit = the number).</summary>
+    Public Enum MonthPattern
+        WholeDigit
+    End Enum
+
 End Namespace

@@ -101,6 +101,10 @@ Namespace GrapeCity.Win.Editors.Fields
 
     Public Class DateMonthField
         Inherits DateField
+        Public Sub New()
+        End Sub
+        Public Sub New(pattern As GrapeCity.Win.Editors.MonthPattern)
+        End Sub
         Friend Overrides ReadOnly Property Pattern As String
             Get
                 Return "MM"
@@ -147,6 +151,11 @@ Namespace GrapeCity.Win.Editors.Fields
     Public Class DateLiteralField
         Inherits DateField
         Public Property Text As String = ""
+        Public Sub New()
+        End Sub
+        Public Sub New(text As String)
+            Me.Text = text
+        End Sub
         Friend Overrides ReadOnly Property Pattern As String
             Get
                 Return DatePattern.Literal(Text)
@@ -170,9 +179,30 @@ Namespace GrapeCity.Win.Editors.Fields
 
     Public Class DateMonthDisplayField
         Inherits DateDisplayField
+        Public Property ShowLeadingZero As Boolean = True
+        Public Sub New()
+        End Sub
+        Public Sub New(showLeadingZero As Boolean, Optional pattern As GrapeCity.Win.Editors.MonthPattern = GrapeCity.Win.Editors.MonthPattern.WholeDigit)
+            Me.ShowLeadingZero = showLeadingZero
+        End Sub
         Friend Overrides ReadOnly Property Pattern As String
             Get
-                Return "MM"
+                Return If(ShowLeadingZero, "MM", "M")
+            End Get
+        End Property
+    End Class
+
+    Public Class DateDayDisplayField
+        Inherits DateDisplayField
+        Public Property ShowLeadingZero As Boolean = True
+        Public Sub New()
+        End Sub
+        Public Sub New(showLeadingZero As Boolean)
+            Me.ShowLeadingZero = showLeadingZero
+        End Sub
+        Friend Overrides ReadOnly Property Pattern As String
+            Get
+                Return If(ShowLeadingZero, "dd", "d")
             End Get
         End Property
     End Class
@@ -180,6 +210,11 @@ Namespace GrapeCity.Win.Editors.Fields
     Public Class DateLiteralDisplayField
         Inherits DateDisplayField
         Public Property Text As String = ""
+        Public Sub New()
+        End Sub
+        Public Sub New(text As String)
+            Me.Text = text
+        End Sub
         Friend Overrides ReadOnly Property Pattern As String
             Get
                 Return DatePattern.Literal(Text)

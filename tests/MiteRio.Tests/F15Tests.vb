@@ -10,6 +10,7 @@ Imports Xunit
 ''' SQL Server の代替（stubs/sqlserver、127.0.0.1、既定ポート 1433、MSSQL_PORT で変更）と db/ の基本データが前提。
 ''' 運用情報はテスト用の会社 ZT01 に書き（プログラムから起動するテストは会社 0001 の値を書いて後で戻す）、後で消す。
 ''' </summary>
+<Collection("FK01")>
 Public Class F15Tests
     Implements IDisposable
 
