@@ -24,7 +24,8 @@ if [ ! -f "$EXE" ]; then
     exit 1
 fi
 
-export MONO_IOMAP=all
+# the program was written for Japanese Windows: dates and numbers in the Japanese culture
+export MONO_IOMAP=all LANG=ja_JP.UTF-8
 if [ -n "$DISPLAY" ]; then
     exec mono "$EXE" 0001 9999 T001 TERM1
 else
