@@ -19,6 +19,8 @@ Partial Public Module Com07
     Public Enum TaxKind As Integer
         ''' <summary>内税</summary>
         Uti = 0
+        ''' <summary>外税</summary>
+        Soto = 1
     End Enum
 
     ''' <summary>ロット管理（M52_HIN.LOT_FL）</summary>

@@ -34,12 +34,6 @@ Partial Public Class AccountItemForm
     Private _updateList As New List(Of CLS_C84_Daijin.DaijinAccountItem)
 
 
-#Region "オーバーライドされたプロパティ"
-
-    ''' <summary>仮想関数実装</summary>
-    Public Overrides Property btnF5 As Button
-
-#End Region
 
 #Region "イベント"
 
@@ -73,8 +67,8 @@ Partial Public Class AccountItemForm
             Call SetNrmCtlCharSetting()
 
             'スプレッド初期設定
-            If SpdMakeNamedStyle(strErrmsg) <> RtnCode.Success Then Exit Sub
-            If SetSpdInfo(strErrmsg) <> RtnCode.Success Then Exit Sub
+            If SpdMakeNamedStyle(strErrmsg) <> RTN_OK Then Exit Sub
+            If SetSpdInfo(strErrmsg) <> RTN_OK Then Exit Sub
 
             '利用者の権限を取得
             With m_Kengen
@@ -115,19 +109,19 @@ Partial Public Class AccountItemForm
             End If
 
             'デフォルトボタン設定
-            If SetShortcutsAll(strErrmsg) <> RtnCode.Success Then Exit Sub
+            If SetShortcutsAll(strErrmsg) <> RTN_OK Then Exit Sub
 
             'Combo初期化
-            If SetStaticCombo(strErrmsg) <> RtnCode.Success Then Exit Sub
+            If SetStaticCombo(strErrmsg) <> RTN_OK Then Exit Sub
 
             ' The item permissions are reset before the sheet is built and copied.
             m_GamenKyoka.Initialize()
 
             'スプレッドシート初期化
-            If SpdInitialize(strErrmsg) <> RtnCode.Success Then Exit Sub
+            If SpdInitialize(strErrmsg) <> RTN_OK Then Exit Sub
 
             'スプレッドシート初期設定（利用者情報等を反映させながらコピー）
-            If SpdCopySheet(strErrmsg) <> RtnCode.Success Then Exit Sub
+            If SpdCopySheet(strErrmsg) <> RTN_OK Then Exit Sub
 
             'フォームの位置の復元
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", buf) = 0 Then
@@ -167,9 +161,9 @@ Partial Public Class AccountItemForm
 
             '会計の状態を表示する。
             If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
-                Me.departmentUsageLabel.Text = "有り"
+                Me.lblBmnSiyo.Text = "有り"
             Else
-                Me.departmentUsageLabel.Text = "無し"
+                Me.lblBmnSiyo.Text = "無し"
             End If
 
             '転記区分を初期化する
@@ -356,7 +350,7 @@ Partial Public Class AccountItemForm
             'F3展開できるセルか？
             Call SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, 0, intFldIdx)
             '個別画面を開き、選択してきた値を設定する
-            If ShowKobetuGamen(intFldIdx, strErrmsg) <> RtnCode.Success Then Exit Sub
+            If ShowKobetuGamen(intFldIdx, strErrmsg) <> RTN_OK Then Exit Sub
             Call ChangeKosinBtnStateToCanUse()
 
         Catch ex As Exception

@@ -24,7 +24,7 @@ Partial Public Class AccountItemForm
 
         ' Of all grid buttons, only the delete checkbox of a record is acted on. lc_LineIdx is the
         ' record index, not the sheet row.
-        If lc_ItemIdx = FieldId.SireCdo_DelChk Then
+        If lc_ItemIdx = FieldId.DelChk Then
             SpdInput_On_DelChk(SpreadControl.ActiveSheet, lc_LineIdx)
         End If
 
@@ -348,82 +348,82 @@ Partial Public Class AccountItemForm
                         .IsSkip = False
                         .CanEditAsNewRow = False
                         Select Case lc_FldIdx
-                            Case FieldId.DvsnNm
+                            Case FieldId.DENKU_CD
                                 .Retu = 0
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = ""
-                            Case FieldId.DvsnCd
+                            Case FieldId.DENKU_RM
                                 .Retu = 0
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = ""
-                            Case FieldId.SwkCdo
+                            Case FieldId.GENKAKE_FL_NM
                                 .Retu = 1
                                 .Dan = 0
-                                ' SwkCdo covers both rows of column 1, so no other field may use
+                                ' GENKAKE_FL_NM covers both rows of column 1, so no other field may use
                                 ' Retu 1.
                                 .RowSpan = 2
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = ""
-                            Case FieldId.SireCdo
+                            Case FieldId.EdtBtn
                                 .Retu = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
-                            Case FieldId.SireCdo_DelChk
+                            Case FieldId.DelChk
                                 .Retu = 2
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
-                            Case FieldId.ZeiCdo
+                            Case FieldId.KARI_BMN_FL
                                 .Retu = 3
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = "□"
-                            Case FieldId.ZeiCdo_KMK_NM
+                            Case FieldId.KARI_BMN
                                 .Retu = 3
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.ZeiCdo_HKM_NM
+                            Case FieldId.KARI_KMK
                                 .Retu = 4
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.ZeihnCdo
+                            Case FieldId.KARI_HJO_FL
                                 .Retu = 5
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = "□"
-                            Case FieldId.ZeihnCdo_KMK_NM
+                            Case FieldId.KARI_HJO
                                 .Retu = 5
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.CtlCdo
+                            Case FieldId.KASI_BMN_FL
                                 .Retu = 6
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = "□"
-                            Case FieldId.CtlCdo_KMK_NM
+                            Case FieldId.KASI_BMN
                                 .Retu = 6
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.CtlTek
+                            Case FieldId.KASI_KMK
                                 .Retu = 7
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
-                            Case FieldId.CrdtCdo
+                            Case FieldId.KASI_HJO_FL
                                 .Retu = 8
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = "□"
-                            Case FieldId.CrdtCdo_KMK_NM
+                            Case FieldId.KASI_HJO
                                 .Retu = 8
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT

@@ -21,29 +21,29 @@ Partial Public Class AccountItemForm
             '*************************************
             '売上データ
             '*************************************
-            If m_clsDaijin.GetMstLst("5", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Uriage).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
+            If m_clsDaijin.GetMstLst("5", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Uri).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
 
             '*************************************
             '仕入データ
             '*************************************
-            If m_clsDaijin.GetMstLst("1", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Siire).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
+            If m_clsDaijin.GetMstLst("1", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Purchase).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
 
 
             '*************************************
             '入金データ
             '*************************************
-            If m_clsDaijin.GetMstLst("6", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Nyukin).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
+            If m_clsDaijin.GetMstLst("6", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Receipt).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
 
 
             '*************************************
             '支払データ
             '*************************************
-            If m_clsDaijin.GetMstLst("3", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Siharai).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
+            If m_clsDaijin.GetMstLst("3", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Payment).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
 
             '*************************************
             '一般データ
             '*************************************
-            If m_clsDaijin.GetMstLst("9", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Ippan).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
+            If m_clsDaijin.GetMstLst("9", g_nTenkiKbn, VoucherCategories(DenBnrIdx.Automatic).AccountItems, PO_ErrMsg, "") < 0 Then Return RtnCode
 
             '2重払用科目データ作成（入力可能なもの）
             Dim LD_DaijinKmk As CLS_C84_Daijin.DaijinAccountItem
@@ -173,9 +173,9 @@ Partial Public Class AccountItemForm
                     LI_DanCnt = Ii * .DanSuu
 
                     '伝票区分
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.DenKbn).Dan, .Fld(Retu.DenKbn).Retu, VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).DENKU_CD, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.DENKU_CD).Dan, .Fld(FieldId.DENKU_CD).Retu, VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).DENKU_CD, False)
                     '伝区名称
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.DenKbnMei).Dan, .Fld(Retu.DenKbnMei).Retu, VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).C06_DENKU_RM, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.DENKU_RM).Dan, .Fld(FieldId.DENKU_RM).Retu, VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).C06_DENKU_RM, False)
 
                     '現掛区分
                     Select Case VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).C06_GENKAKE_FL
@@ -197,24 +197,24 @@ Partial Public Class AccountItemForm
 
 
                     '現掛区分
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.GenKake).Dan, .Fld(Retu.GenKake).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.GENKAKE_FL_NM).Dan, .Fld(FieldId.GENKAKE_FL_NM).Retu, LS_GenKake, False)
                     '編集
                     If VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).DelChk = True Then
                         LS_GenKake = ""
                     Else
                         LS_GenKake = "編集"
                     End If
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.DEL).Dan, .Fld(Retu.DEL).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.EdtBtn).Dan, .Fld(FieldId.EdtBtn).Retu, LS_GenKake, False)
 
                     '再２重払区分
-                    SpdComm.SetCellValue_Boolean(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.RE2JyuBnFL).Dan, .Fld(Retu.RE2JyuBnFL).Retu, VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).DelChk, False)
+                    SpdComm.SetCellValue_Boolean(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu, VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).DelChk, False)
 
                     If VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).KARI_BMN_FL = 1 Then
                         LS_GenKake = "■"
                     Else
                         LS_GenKake = "□"
                     End If
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KarBMN_FL).Dan, .Fld(Retu.KarBMN_FL).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KARI_BMN_FL).Dan, .Fld(FieldId.KARI_BMN_FL).Retu, LS_GenKake, False)
 
                     With VoucherCategories(PI_DenBnrIdx).AccountItems(Ii)
                         ' Codes are trimmed and right-aligned to width 4, so " 12" shows as "
@@ -227,7 +227,7 @@ Partial Public Class AccountItemForm
                         End If
                     End With
                     '借方部門
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KarBMN).Dan, .Fld(Retu.KarBMN).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KARI_BMN).Dan, .Fld(FieldId.KARI_BMN).Retu, LS_GenKake, False)
 
                     With VoucherCategories(PI_DenBnrIdx).AccountItems(Ii)
                         If Trim(.KARI_KMK) = "" Then
@@ -237,7 +237,7 @@ Partial Public Class AccountItemForm
                         End If
                     End With
                     '借方科目
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KamKMK).Dan, .Fld(Retu.KamKMK).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KARI_KMK).Dan, .Fld(FieldId.KARI_KMK).Retu, LS_GenKake, False)
 
                     If VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).KARI_HJO_FL = 1 Then
                         LS_GenKake = "■"
@@ -245,7 +245,7 @@ Partial Public Class AccountItemForm
                         LS_GenKake = "□"
                     End If
                     '借方補助
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KamHJO_FL).Dan, .Fld(Retu.KamHJO_FL).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KARI_HJO_FL).Dan, .Fld(FieldId.KARI_HJO_FL).Retu, LS_GenKake, False)
 
                     With VoucherCategories(PI_DenBnrIdx).AccountItems(Ii)
                         If Trim(.KARI_HJO) = "" Then
@@ -255,7 +255,7 @@ Partial Public Class AccountItemForm
                         End If
                     End With
                     '借方補助ｺｰﾄﾞ
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KamHJOCD).Dan, .Fld(Retu.KamHJOCD).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KARI_HJO).Dan, .Fld(FieldId.KARI_HJO).Retu, LS_GenKake, False)
 
                     If VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).KASI_BMN_FL = 1 Then
                         LS_GenKake = "■"
@@ -263,7 +263,7 @@ Partial Public Class AccountItemForm
                         LS_GenKake = "□"
                     End If
                     '貸方部門FLG
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KasBMN_FL).Dan, .Fld(Retu.KasBMN_FL).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KASI_BMN_FL).Dan, .Fld(FieldId.KASI_BMN_FL).Retu, LS_GenKake, False)
 
                     With VoucherCategories(PI_DenBnrIdx).AccountItems(Ii)
                         If Trim(.KASI_BMN) = "" Then
@@ -273,7 +273,7 @@ Partial Public Class AccountItemForm
                         End If
                     End With
                     '貸方部門
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KasBMN).Dan, .Fld(Retu.KasBMN).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KASI_BMN).Dan, .Fld(FieldId.KASI_BMN).Retu, LS_GenKake, False)
 
                     With VoucherCategories(PI_DenBnrIdx).AccountItems(Ii)
                         If Trim(.KASI_KMK) = "" Then
@@ -283,7 +283,7 @@ Partial Public Class AccountItemForm
                         End If
                     End With
                     '貸方科目
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KasKMK).Dan, .Fld(Retu.KasKMK).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KASI_KMK).Dan, .Fld(FieldId.KASI_KMK).Retu, LS_GenKake, False)
 
                     If VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).KASI_HJO_FL = 1 Then
                         LS_GenKake = "■"
@@ -291,7 +291,7 @@ Partial Public Class AccountItemForm
                         LS_GenKake = "□"
                     End If
                     '貸方補助
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KasHJO_FL).Dan, .Fld(Retu.KasHJO_FL).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KASI_HJO_FL).Dan, .Fld(FieldId.KASI_HJO_FL).Retu, LS_GenKake, False)
 
                     With VoucherCategories(PI_DenBnrIdx).AccountItems(Ii)
                         If Trim(.KASI_HJO) = "" Then
@@ -301,16 +301,16 @@ Partial Public Class AccountItemForm
                         End If
                     End With
                     '貸方補助ｺｰﾄﾞ
-                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(Retu.KasHJOCD).Dan, .Fld(Retu.KasHJOCD).Retu, LS_GenKake, False)
+                    SpdComm.SetCellValue_String(SpreadControl.Sheets(PI_DenBnrIdx), LI_DanCnt + .Fld(FieldId.KASI_HJO).Dan, .Fld(FieldId.KASI_HJO).Retu, LS_GenKake, False)
 
                     '削除行の背景色を変更
                     If VoucherCategories(PI_DenBnrIdx).AccountItems(Ii).DelChk = True Then
-                        ' Locks every row of the block, but only the columns right of RE2JyuBnFL
-                        ' up to ColCnt_Dsp - 1. Columns up to and including RE2JyuBnFL keep their
+                        ' Locks every row of the block, but only the columns right of DelChk
+                        ' up to ColCnt_Dsp - 1. Columns up to and including DelChk keep their
                         ' state.
                         For LI_DelIdx As Integer = LI_DanCnt To LI_DanCnt + m_SpdInfo.DanSuu - 1
 
-                            For LI_LenBTC As Integer = m_SpdInfo.Fld(Retu.RE2JyuBnFL).Retu + 1 To m_SpdInfo.ColCnt_Dsp - 1
+                            For LI_LenBTC As Integer = m_SpdInfo.Fld(FieldId.DelChk).Retu + 1 To m_SpdInfo.ColCnt_Dsp - 1
 
                                 '指定セルを入力不可
                                 SpdComm.SetCellState_Editable(SpreadControl.Sheets(PI_DenBnrIdx), LI_DelIdx, LI_LenBTC, False)
@@ -320,7 +320,7 @@ Partial Public Class AccountItemForm
                         Next
 
                         '色設定
-                        SpreadControl.Sheets(PI_DenBnrIdx).Cells(LI_DanCnt, m_SpdInfo.Fld(Retu.RE2JyuBnFL).Retu + 1, LI_DanCnt + m_SpdInfo.DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
+                        SpreadControl.Sheets(PI_DenBnrIdx).Cells(LI_DanCnt, m_SpdInfo.Fld(FieldId.DelChk).Retu + 1, LI_DanCnt + m_SpdInfo.DanSuu - 1, m_SpdInfo.ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
                     End If
 
                     ' Called for every item, deleted or not, with the first row of the item's

@@ -60,7 +60,7 @@ Partial Public Class JournalEntryForm
     ' 　戻値：
     ' 　機能：該当コントロールの説明をセット
     ' ********************************************************************************
-    Private Sub NrmCtl_GotFocus(sender As Object, e As System.EventArgs) Handles txtTekiyou.GotFocus, CreditAccountCode.GotFocus, CreditBreakdownCode2Text.GotFocus, CreditBreakdownCode1Text.GotFocus, CreditSubAccountCode.GotFocus, txtKasiBmnCd.GotFocus, txtKasiJigyo.GotFocus, txtKasiZei.GotFocus, txtKasiZeiFl.GotFocus, DebitAccountCode.GotFocus, txtKariBunKmkCd2.GotFocus, txtKariBunKmkCd1.GotFocus, DebitSubAccountCode.GotFocus, txtKariBmnCd.GotFocus, txtKariJigyo.GotFocus, txtKariZeiFl.GotFocus, txtKariZei.GotFocus, txtKariGak.GotFocus, txtDenpyoYmd.GotFocus, txtDenpyoNo.GotFocus, cboFusen.GotFocus, btnOk.GotFocus, btnCancel.GotFocus, _
+    Private Sub NrmCtl_GotFocus(sender As Object, e As System.EventArgs) Handles SummaryText.GotFocus, CreditAccountCode.GotFocus, CreditBreakdownCode2Text.GotFocus, CreditBreakdownCode1Text.GotFocus, CreditSubAccountCode.GotFocus, txtKasiBmnCd.GotFocus, CreditBusinessCode.GotFocus, txtKasiZei.GotFocus, txtKasiZeiFl.GotFocus, DebitAccountCode.GotFocus, txtKariBunKmkCd2.GotFocus, txtKariBunKmkCd1.GotFocus, DebitSubAccountCode.GotFocus, txtKariBmnCd.GotFocus, txtKariJigyo.GotFocus, txtKariZeiFl.GotFocus, txtKariZei.GotFocus, txtKariGak.GotFocus, txtDenpyoYmd.GotFocus, txtDenpyoNo.GotFocus, cboFusen.GotFocus, btnOk.GotFocus, btnCancel.GotFocus, _
             txtKasiZeiKbn.GotFocus, txtKasiGak.GotFocus, txtKariZeiKbn.GotFocus, txtDenpyoBmn.GotFocus, txtDensiBunsyo.GotFocus, chkKasiBmnFl.GotFocus, chkKasiBunFl.GotFocus, chkKasiHjoFl.GotFocus, chkKariHjoFl.GotFocus, chkKariBmnFl.GotFocus, chkKariBunFl.GotFocus, txtKikanFl.GotFocus
         ' The help text is looked up by control Name, so renaming a control changes which
         ' description is shown.
@@ -88,7 +88,7 @@ Partial Public Class JournalEntryForm
     ' 　戻値：
     ' 　機能：未更新フラグ設定されたときだけOKボタン使用可能とする
     ' ********************************************************************************
-    Private Sub NrmCtl_ModifiedChanged(sender As Object, e As System.EventArgs) Handles txtTekiyou.ModifiedChanged, DebitAccountCode.ModifiedChanged, CreditAccountCode.ModifiedChanged, CreditBreakdownCode2Text.ModifiedChanged, CreditBreakdownCode1Text.ModifiedChanged, CreditSubAccountCode.ModifiedChanged, txtKasiBmnCd.ModifiedChanged, DebitSubAccountCode.ModifiedChanged, txtKariBunKmkCd2.ModifiedChanged, txtKariBunKmkCd1.ModifiedChanged, txtKariBmnCd.ModifiedChanged, cboFusen.ModifiedChanged, txtDensiBunsyo.ModifiedChanged
+    Private Sub NrmCtl_ModifiedChanged(sender As Object, e As System.EventArgs) Handles SummaryText.ModifiedChanged, DebitAccountCode.ModifiedChanged, CreditAccountCode.ModifiedChanged, CreditBreakdownCode2Text.ModifiedChanged, CreditBreakdownCode1Text.ModifiedChanged, CreditSubAccountCode.ModifiedChanged, txtKasiBmnCd.ModifiedChanged, DebitSubAccountCode.ModifiedChanged, txtKariBunKmkCd2.ModifiedChanged, txtKariBunKmkCd1.ModifiedChanged, txtKariBmnCd.ModifiedChanged, cboFusen.ModifiedChanged, txtDensiBunsyo.ModifiedChanged
 
         ' OK is only ever switched on here. A control whose Modified turns back to False does not
         ' disable it again.
@@ -171,9 +171,9 @@ Partial Public Class JournalEntryForm
     ' 　戻値：
     ' 　機能：テキスト項目 Validatingイベント処理
     ' ********************************************************************************
-    Private Sub txtNrmCtl_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTekiyou.Validating, txtDensiBunsyo.Validating
+    Private Sub txtNrmCtl_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles SummaryText.Validating, txtDensiBunsyo.Validating
 
-        ' This handler is only wired to txtTekiyou and txtDensiBunsyo. A sender that is not a
+        ' This handler is only wired to SummaryText and txtDensiBunsyo. A sender that is not a
         ' GcTextBox would throw here.
         Dim wTxt As GrapeCity.Win.Editors.GcTextBox = CType(sender, GrapeCity.Win.Editors.GcTextBox)
 

@@ -29,7 +29,7 @@ Partial Public Class TaxRateRegistrationForm
         ' Stays -255 unless every step succeeds; only a complete run returns 0.
         SetStaticCombo = -255
 
-        Dim lstKazeiMst As New List(Of ConsumptionTaxRepository.KazeiHeader)
+        Dim lstKazeiMst As New List(Of CLS_M01_Kazei.gtypKazeiHd)
 
         Try
             'エラーメッセージ初期化
@@ -64,8 +64,8 @@ Partial Public Class TaxRateRegistrationForm
 
             ' 控除区分
             Me.PaymentKindCombo.Items.Clear()
-            Me.PaymentKindCombo.AddList("仮払消費税", TaxPaymentKind.Karibarai)
-            Me.PaymentKindCombo.AddList("仮受消費税", TaxPaymentKind.Kariuke)
+            Me.PaymentKindCombo.AddList("仮払消費税", genmHukbn.Karibarai)
+            Me.PaymentKindCombo.AddList("仮受消費税", genmHukbn.Kariuke)
 
             ' 税率区分
             Me.TaxRateKindCombo.Items.Clear()
@@ -446,7 +446,7 @@ Partial Public Class TaxRateRegistrationForm
             If m_curRow >= 0 AndAlso m_curCol >= 0 Then
                 ' カレントセルに対しエディタが対応しているかチェック
                 If SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol) = True Then
-                    SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, wIdx)
+                    SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, wIdx, 0)
 
                     ' 項目の属性に応じて操作するエディタコントロールを設定する
                     Select Case wIdx

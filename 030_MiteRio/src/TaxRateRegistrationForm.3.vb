@@ -68,7 +68,7 @@ Partial Public Class TaxRateRegistrationForm
     ' スプレッドに表示
     '  Ret    0:OK, 0<>NG
     '------------------------------------------------------
-    Private Function SetSpdFromList(ByVal PI_Bd As List(Of ConsumptionTaxRepository.KazeiDetail), _
+    Private Function SetSpdFromList(ByVal PI_Bd As List(Of CLS_M01_Kazei.gtypKazeiBd), _
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim i As Integer
@@ -472,15 +472,15 @@ Partial Public Class TaxRateRegistrationForm
                 KazeiShortNameText.Modified = False
                 ' Only Kariuke selects index 1; every other value selects index 0.
                 Select Case .HUKBN
-                    Case TaxPaymentKind.Kariuke
+                    Case genmHukbn.Kariuke
                         PaymentKindCombo.SelectedIndex = 1
                     Case Else
                         PaymentKindCombo.SelectedIndex = 0
                 End Select
                 PaymentKindCombo.Modified = False
-                ' Only Kado_r_suu selects index 0; every other value selects index 1.
+                ' Only Common selects index 0; every other value selects index 1.
                 Select Case .ZEIRIT_KBN
-                    Case genmZeiRitKbn.Kado_r_suu
+                    Case genmZeiRitKbn.Common
                         TaxRateKindCombo.SelectedIndex = 0
                     Case Else
                         TaxRateKindCombo.SelectedIndex = 1

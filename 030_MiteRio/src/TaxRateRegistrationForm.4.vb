@@ -211,7 +211,7 @@ Partial Public Class TaxRateRegistrationForm
                 .MNT_YMD = ""
                 .INPMAN = FK01.gstrInpMan
 
-                .KousinSiji = ConsumptionTaxRepository.enmKouSiji.Upd
+                .KousinSiji = CLS_M01_Kazei.enmKouSiji.Upd
 
             End With
 
@@ -230,8 +230,8 @@ Partial Public Class TaxRateRegistrationForm
         Dim intRtn As Integer
         Dim iiRowS, iiRowE As Integer
 
-        Dim tBD As ConsumptionTaxRepository.KazeiDetail
-        tBD = New ConsumptionTaxRepository.KazeiDetail
+        Dim tBD As CLS_M01_Kazei.gtypKazeiBd
+        tBD = New CLS_M01_Kazei.gtypKazeiBd
 
         intRtn = -255
         Try
@@ -267,9 +267,9 @@ Partial Public Class TaxRateRegistrationForm
                         ' Rows are never sent as updates: a ticked row is sent as Skip and every
                         ' other row as Add.
                         If tBD.DelChk = True Then
-                            tBD.KousinSiji = ConsumptionTaxRepository.enmKouSiji.Skip
+                            tBD.KousinSiji = CLS_M01_Kazei.enmKouSiji.Skip
                         Else
-                            tBD.KousinSiji = ConsumptionTaxRepository.enmKouSiji.Add
+                            tBD.KousinSiji = CLS_M01_Kazei.enmKouSiji.Add
                         End If
 
                         m_KazeiNew.Bd.Add(tBD)
@@ -509,8 +509,8 @@ Partial Public Class TaxRateRegistrationForm
             With frmDisp
 
                 '課税区分マスタ追加
-                Dim tHd As ConsumptionTaxRepository.KazeiHeader
-                tHd = New ConsumptionTaxRepository.KazeiHeader
+                Dim tHd As CLS_M01_Kazei.gtypKazeiHd
+                tHd = New CLS_M01_Kazei.gtypKazeiHd
 
                 tHd.Initialize()
                 tHd.KAZEI = .m_Add_KazeiCd
@@ -522,21 +522,21 @@ Partial Public Class TaxRateRegistrationForm
                 tHd.KAZEI_RM = KazeiShortNameText.Text.Trim
 
                 tHd.ZEIBUN = 1
-                tHd.HUKBN = FKDef.TaxPaymentKind.Kariuke
+                tHd.HUKBN = FKDef.genmHukbn.Kariuke
 
                 tHd.BUGYO_I_ZEIKBN = Me.CommissionerTaxKindText.Text
                 tHd.DAIJIN_ZEIKBN = Me.MinisterTaxKindText.Text
 
-                tHd.KousinSiji = ConsumptionTaxRepository.enmKouSiji.Add
+                tHd.KousinSiji = CLS_M01_Kazei.enmKouSiji.Add
                 tHd.INPMAN = FK01.gstrInpMan
 
                 '課税区分明細マスタ(登録キー値に含まない項目)
-                Dim tBd As ConsumptionTaxRepository.KazeiDetail
-                tBd = New ConsumptionTaxRepository.KazeiDetail
+                Dim tBd As CLS_M01_Kazei.gtypKazeiBd
+                tBd = New CLS_M01_Kazei.gtypKazeiBd
                 tBd.Initialize()
 
                 tBd.SEKOU = "10000101"
-                tBd.KousinSiji = ConsumptionTaxRepository.enmKouSiji.Add
+                tBd.KousinSiji = CLS_M01_Kazei.enmKouSiji.Add
 
                 ' The new category is inserted together with one detail row.
                 tHd.Bd.Add(tBd)

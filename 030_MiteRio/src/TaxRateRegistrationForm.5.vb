@@ -9,6 +9,11 @@ Partial Public Class TaxRateRegistrationForm
     'デリゲート
     Public Delegate Sub AfterBgwKousinEventHandler(ByRef sender As Object)
 
+    ''' <summary>バックグラウンド更新の完了を通知する（AfterBgwKousin を発生させる）</summary>
+    Public Sub RaiseEvent_AfterBgwKousin()
+        RaiseEvent AfterBgwKousin(Me)
+    End Sub
+
     'コンボインデックス
     Private Enum CboIdx_Hukbn As Integer
         Karibarai

@@ -72,11 +72,11 @@ Partial Public Class TaxRateRegistrationForm
     Private m_Yobidasimoto_Handle As Integer
 
     '消費税決算クラス
-    Private _kazeiRepository As ConsumptionTaxRepository
+    Private _kazeiRepository As CLS_M01_Kazei
     '旧選択場所データ
-    Private m_KazeiOld As ConsumptionTaxRepository.KazeiHeader
+    Private m_KazeiOld As CLS_M01_Kazei.gtypKazeiHd
     '新選択場所データ
-    Private m_KazeiNew As ConsumptionTaxRepository.KazeiHeader
+    Private m_KazeiNew As CLS_M01_Kazei.gtypKazeiHd
 
     '更新用情報
     Private m_BgKousin As typBgKousinInfo

@@ -241,7 +241,7 @@ Partial Class BillingTrendForm
         Me.ClientCodeBox.orgNeedKeyDownSansyo = True
         Me.ClientCodeBox.orgNeedValidCheck = True
         Me.ClientCodeBox.orgNeedZaikoYou = False
-        Me.ClientCodeBox.orgSiyoFlg = MiteRio.ClientMaster.UsageFlag.SiyoAll
+        Me.ClientCodeBox.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
         Me.ClientCodeBox.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Seqsk
         Me.ClientCodeBox.Size = New System.Drawing.Size(129, 19)
         Me.ClientCodeBox.TabIndex = 0

@@ -510,7 +510,7 @@ Public Class BillingTrendForm
 
             If Me.ClientCodeBox.Text.Trim <> "" Then
 
-                Call FK02.FK02_Search_Toksk(Me.ClientCodeBox.Text.Trim, False, FK02.UsageFlag.SiyoAll, "", 0, 0)
+                Call FK02.FK02_Search_Toksk(Me.ClientCodeBox.Text.Trim, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
 
                 ' Clients whose closing type is Tudo are rejected. This path jumps out through
                 ' Finally, which shows the message.
@@ -696,22 +696,22 @@ Exit_Function:
 
             ' The FK26 conditions are shared global state. They are reset for every client so
             ' nothing carries over from the previous one.
-            Call BillingData.gusrFK26_Joken.Initialize()
-            BillingData.gusrFK26_Joken.PgId = "LU14"
-            BillingData.gusrFK26_Joken.onlyPreSime = False
-            BillingData.gusrFK26_Joken.gokeiUriOnly = False '集計方法
+            Call FK26.gusrFK26_Joken.Initialize()
+            FK26.gusrFK26_Joken.PgId = "LU14"
+            FK26.gusrFK26_Joken.onlyPreSime = False
+            FK26.gusrFK26_Joken.gokeiUriOnly = False '集計方法
 
-            BillingData.gusrFK26_Joken.SeqskCdFr = PI_SeqskCd
-            BillingData.gusrFK26_Joken.SeqskCdTo = PI_SeqskCd
-            BillingData.gusrFK26_Joken.FuyoFukumu = True
+            FK26.gusrFK26_Joken.SeqskCdFr = PI_SeqskCd
+            FK26.gusrFK26_Joken.SeqskCdTo = PI_SeqskCd
+            FK26.gusrFK26_Joken.FuyoFukumu = True
 
-            BillingData.gusrFK26_Joken.Jogai = BillingData.enmFk26Jogai.None
+            FK26.gusrFK26_Joken.Jogai = FK26.enmFk26Jogai.None
 
             For intKey As Integer = 0 To PI_drArr.Length - 1
 
-                BillingData.gusrFK26_Joken.SimeYmd = PI_drArr(intKey)("SEIQ_YMD").ToString
+                FK26.gusrFK26_Joken.SimeYmd = PI_drArr(intKey)("SEIQ_YMD").ToString
 
-                intRet = BillingData.FK26_GetData_Seqsk(strMsg)
+                intRet = FK26.FK26_GetData_Seqsk(strMsg)
 
                 If intRet < 0 Then Exit Try
 
@@ -719,17 +719,17 @@ Exit_Function:
 
                     ' The first result is copied whole, which gives the table its schema even when
                     ' that result is empty.
-                    WorkTable = BillingData.gdtFK26_Seqsk.Copy
+                    WorkTable = FK26.SummaryTable.Copy
                     WorkTable.TableName = PI_SeqskCd
                     ' Cleared so ImportRow can add rows whose key values repeat without raising a
                     ' constraint error.
                     WorkTable.PrimaryKey = Nothing
 
-                ElseIf BillingData.gdtFK26_Seqsk.Rows.Count > 0 Then
+                ElseIf FK26.SummaryTable.Rows.Count > 0 Then
 
                     ' Only the first row of each later result is kept. A close date with an empty
                     ' result adds no row at all.
-                    WorkTable.ImportRow(BillingData.gdtFK26_Seqsk.Rows(0))
+                    WorkTable.ImportRow(FK26.SummaryTable.Rows(0))
 
                 End If
 
@@ -1147,7 +1147,7 @@ Exit_Function:
             sbHeader.AppendLine("入金グループ: " & cboNyukinGrpKbn.SelectedItem.Text)
             sbHeader.AppendLine("締切日範囲: " & Com06.Com06_DayFmt(Me.txtSimeDate_From.Text) & "～" & Com06.Com06_DayFmt(Me.txtSimeDate_To.Text))
             'エクセル起動
-            Call ExcelExporter.SetExceDirectOut(Me, C_XLS_SHEET_NM, Me.spdBody, sbHeader, strMsg)
+            Call Com08.SetExceDirectOut(Me, C_XLS_SHEET_NM, Me.spdBody, sbHeader, strMsg)
 
         Catch ex As Exception
 

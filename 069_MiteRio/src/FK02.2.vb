@@ -318,6 +318,7 @@ Partial Public Module FK02
 
             ' 使用区分
             .SIYO_KBN = CType(PI_dtRow("SIYO_KBN"), FKDef.genmSiyoKbn)
+            .SHA_SIM_YMD = PI_dtRow("SHA_SIM_YMD").ToString.Trim
 
         End With
 

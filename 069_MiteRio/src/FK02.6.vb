@@ -131,6 +131,7 @@ Partial Public Module FK02
         Public FB_TESURYO As Decimal 'FB_手数料区分
         Public FB_FURI_HOU_FL As FKDef.genmFbFuriHouFl 'FB_振フラ方法区分
         Public SIYO_KBN As FKDef.genmSiyoKbn '仕_仕入先_使用区分
+        Public SHA_SIM_YMD As String '仕_支払締処理日(yyyyMMdd)
         Public GAIKOKU_FL_CheckOn As Integer '外国仕入先選択
         Public GAIKOKU_FL_LockOn As Integer '外国仕入先不可
 
@@ -140,6 +141,7 @@ Partial Public Module FK02
         ''' </summary>
         Public Sub Initialize()
             Me.SIRSK_CD = ""
+            Me.SHA_SIM_YMD = ""
             Me.SIRSK_NM1 = ""
             Me.SIRSK_NM2 = ""
             Me.SIRSK_RM = ""

@@ -352,26 +352,26 @@ Module PaymentSchedule
         End Select
 
         strSql.AppendLine(" SUM(YOT.KAISYU_KIN) AS KAISYU_KIN, ")
-        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Furikomi) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS FURIKOMI, ")
-        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Genkin) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS GENKIN, ")
-        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Kitte) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS TEGATA, ")
-        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Kogitte) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOGITTE, ")
-        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Koufuri) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOUFURI, ")
-        strSql.AppendLine(" SUM( CASE  WHEN YOT.KAISYU_SYU_FL < " & CInt(enmKaisyuSyuFl.Furikomi) & " THEN YOT.KAISYU_KIN WHEN YOT.KAISYU_SYU_FL > " & CInt(enmKaisyuSyuFl.Koufuri) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS SONOTA, ")
+        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Furikomi) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS FURIKOMI, ")
+        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Genkin) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS GENKIN, ")
+        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Tegata) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS TEGATA, ")
+        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Kogitte) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOGITTE, ")
+        strSql.AppendLine(" SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Koufuri) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS KOUFURI, ")
+        strSql.AppendLine(" SUM( CASE  WHEN YOT.KAISYU_SYU_FL < " & CInt(FKDef.genmKaisyuSyuFl.Furikomi) & " THEN YOT.KAISYU_KIN WHEN YOT.KAISYU_SYU_FL > " & CInt(FKDef.genmKaisyuSyuFl.Koufuri) & " THEN YOT.KAISYU_KIN ELSE 0 END) AS SONOTA, ")
         strSql.AppendLine(" YOT.SIME_YMD AS SIME_YMD ")
 
 
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Furikomi) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_FURIKOMI ")               'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Genkin) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_GENKIN ")                  'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Kitte) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_TEGATA ")                     'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Kogitte) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_KOGITTE ")                 'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Koufuri) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_KOUFURI ")                'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Furikomi) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_FURIKOMI ")               'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Genkin) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_GENKIN ")                  'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Tegata) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_TEGATA ")                     'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Kogitte) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_KOGITTE ")                 'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Koufuri) & " THEN YOT.UTI_KAIK_KIN ELSE 0 END) AS UTI_KAIK_KOUFURI ")                'ADD 2020/01/15
 
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Furikomi) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_FURIKOMI ")                  'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Genkin) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_GENKIN ")                     'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Kitte) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_TEGATA ")                    'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Kogitte) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_KOGITTE ")                'ADD 2020/01/15
-        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(enmKaisyuSyuFl.Koufuri) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_KOUFURI ")               'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Furikomi) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_FURIKOMI ")                  'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Genkin) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_GENKIN ")                     'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Tegata) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_TEGATA ")                    'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Kogitte) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_KOGITTE ")                'ADD 2020/01/15
+        strSql.AppendLine(" , SUM( CASE YOT.KAISYU_SYU_FL WHEN " & CInt(FKDef.genmKaisyuSyuFl.Koufuri) & " THEN YOT.UTI_MIHA_KIN ELSE 0 END) AS UTI_MIHA_KOUFURI ")               'ADD 2020/01/15
 
         strSql.AppendLine(" , '' AS SIHA_SUMI ")
         strSql.AppendLine(" , 0 AS ADD_SIHA_DEN ")
@@ -658,7 +658,7 @@ Module PaymentSchedule
 
                     '支払処理（締め処理）をしない発注先の場合(判定しない)
                     If gunySIHAKYOKA_KBN = 0 AndAlso
-                                   FK02.FK02_Search_Sihsk(strKensakuKey, False, FK02.UsageKind.SiyoAll, "", 0, 0) = 0 Then
+                                   FK02.FK02_Search_Sihsk(strKensakuKey, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0) = 0 Then
 
                         '締め処理をしているか、日付を元に判定'//ADD 2015/04/23 ↓↓↓↓↓↓
                         Dim str締処理後日付 As String = ""

@@ -200,7 +200,7 @@ Partial Class PaymentScheduleForm
         Me.txtSihskCdTo.orgNeedKeyDownSansyo = True
         Me.txtSihskCdTo.orgNeedValidCheck = True
         Me.txtSihskCdTo.orgNeedZaikoYou = False
-        Me.txtSihskCdTo.orgSiyoFlg = FK02.UsageKind.SiyoAll
+        Me.txtSihskCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSihskCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sihsk
         Me.txtSihskCdTo.Size = New System.Drawing.Size(126, 19)
         Me.txtSihskCdTo.TabIndex = 4
@@ -230,7 +230,7 @@ Partial Class PaymentScheduleForm
         Me.txtSihskCdFr.orgNeedKeyDownSansyo = True
         Me.txtSihskCdFr.orgNeedValidCheck = True
         Me.txtSihskCdFr.orgNeedZaikoYou = False
-        Me.txtSihskCdFr.orgSiyoFlg = FK02.UsageKind.SiyoAll
+        Me.txtSihskCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSihskCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sihsk
         Me.txtSihskCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtSihskCdFr.TabIndex = 3

@@ -1734,10 +1734,10 @@ PROC_EXIT:
                             End If
 
                             '支払先マスタ読込
-                            FK02.FK02_Search_Sihsk(.Cells(j, enmCol.SihskCd).Text.Trim, False, FK02.UsageKind.SiyoAll, "", 0, 0)
+                            FK02.FK02_Search_Sihsk(.Cells(j, enmCol.SihskCd).Text.Trim, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
 
                             '取引先がマスタ画面で使用不可にした場合　（2013-09-08）
-                            If FK02.gusrFK02_Sihsk.SIYO_KBN = FKDef.genmSiyoKbn.SiyoNashi Then
+                            If FK02.gusrFK02_Sihsk.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff Then
 
                                 PO_ErrMsg = "使用区分が「使用しない」のため支払伝票を登録できません" & vbCrLf &
                                     "(" & .Cells(j, enmCol.SihskRm).Text.Trim _
@@ -1750,7 +1750,7 @@ PROC_EXIT:
                             chkArgs = New FK01.gtypSimeYmdChkArgs()
 
                             '支払締日算出
-                            If FK01.gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.No AndAlso dataid = 0 Then
+                            If FK01.gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Nasi AndAlso dataid = 0 Then
                                 Dim chknewYMD As String = ""
                                 chkArgs.Initialize()
                                 chkArgs.SIME_TYPE = FK02.gusrFK02_Sihsk.SIME_TYPE

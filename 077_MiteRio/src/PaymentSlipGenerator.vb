@@ -1,14 +1,15 @@
 Module PaymentSlipGenerator
+    Private Const C_CANCEL As Integer = 100  '処理中止(利用者が中止した)
     ''' <summary>
     ''' Reloaded at the start of every run and read by FK14_GetZeirit.
     ''' </summary>
-    Private m_KazeiAll() As MDL_FK14.TaxRecord 'TaxMaster.FK14_SetKazeiInfoで取得
+    Private m_KazeiAll() As MDL_FK14.gtypFK14Kazei 'TaxMaster.FK14_SetKazeiInfoで取得
     ''' <summary>
     ''' Module-level, so it is cleared and refilled at the start of each MakeSirhaDenpyo call.
     ''' </summary>
-    Private m_ShaHdLst As New List(Of SlipDataAccess.SlipHeader)
-    Private m_clsSha As New SlipDataAccess(gcnnMain)
-    Private m_clsKoza As New AccountDataAccess(gcnnMain)
+    Private m_ShaHdLst As New List(Of CLS_D81_Sha.gtypShaHd)
+    Private m_clsSha As New CLS_D81_Sha(gcnnMain)
+    Private m_clsKoza As New CLS_M24_Koza(gcnnMain)
     ''' <summary>
     ''' The number of slips inserted in the current run, reset at the start of each call.
     ''' </summary>
@@ -99,7 +100,7 @@ Module PaymentSlipGenerator
             ' own message, and other failures keep the message from the load.
             W_Ret = MDL_FK14.FK14_SetKazeiInfo(m_KazeiAll, PO_ErrMsg)
             If W_Ret <> C_NORMAL Then
-                If W_Ret = C_NOTFOUND Then
+                If W_Ret = C_NOTHING Then
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & "（課税区分マスタのﾃﾞｰﾀが空です。）"
                 End If
                 Exit Try
@@ -132,7 +133,7 @@ Module PaymentSlipGenerator
             For I As Integer = 0 To PI_sihaDenInfo.Count - 1
 
                 '新規データ作成
-                Dim W_AddDenHd As SlipDataAccess.SlipHeader = New SlipDataAccess.SlipHeader
+                Dim W_AddDenHd As CLS_D81_Sha.gtypShaHd = New CLS_D81_Sha.gtypShaHd
                 W_AddDenHd.Initialize()
                 W_Ret = SetShaStructForAdd(PI_sihaDenInfo(I), W_AddDenHd, PO_ErrMsg)
                 If W_Ret <> C_NORMAL Then
@@ -188,7 +189,7 @@ Module PaymentSlipGenerator
                     End If
 
                     '支払明細データ作成
-                    Dim W_AddDenBd As SlipDataAccess.SlipDetail = New SlipDataAccess.SlipDetail
+                    Dim W_AddDenBd As CLS_D81_Sha.gtypShaBd = New CLS_D81_Sha.gtypShaBd
                     W_AddDenBd.Initialize()
                     W_Ret = SetShaBdStructForAdd(PI_sihaDenInfo(I), W_AddDenHd, W_AddDenBd, W_DenkuCd, W_Kin, W_UtiKaiKin, W_UtiMiKin, PO_ErrMsg)
                     If W_Ret <> C_NORMAL Then
@@ -216,12 +217,12 @@ Module PaymentSlipGenerator
                                     If Not PI_sihaDenInfo(I).sihaRec.KOZA_CD.Trim = "" Then
                                         '口座コードがある場合
                                         '口座マスタから該当データ取得
-                                        Dim r_utiKoza As AccountDataAccess.AccountRecord = New AccountDataAccess.AccountRecord
+                                        Dim r_utiKoza As CLS_M24_Koza.gtypKoza = New CLS_M24_Koza.gtypKoza
                                         ' The account record is only fetched to check that it
                                         ' exists. Not-found gets its own message.
                                         W_Ret = m_clsKoza.GetOneKoza(PI_sihaDenInfo(I).sihaRec.KOZA_CD.Trim, r_utiKoza, PO_ErrMsg)
                                         If W_Ret <> C_NORMAL Then
-                                            If W_Ret = C_NOTFOUND Then
+                                            If W_Ret = C_NOTHING Then
                                                 PO_ErrMsg = "システムエラーです。" & vbCrLf & "口座マスタから該当ﾃﾞｰﾀを取得できませんでした。" & vbCrLf & _
                                                             "（口座マスタ　口座コード[" & PI_sihaDenInfo(I).sihaRec.KOZA_CD.Trim & "]）"
                                             End If
@@ -486,7 +487,7 @@ Module PaymentSlipGenerator
     ''' <para>[V.3.40]2024/01/05                        #回収(受入力時の変更)に締日追加</para>
     ''' </history>
     Private Function SetShaStructForAdd(PI_SihaInfo As SihaDenInfo,
-                                        ByRef PO_HdStruct As SlipDataAccess.SlipHeader,
+                                        ByRef PO_HdStruct As CLS_D81_Sha.gtypShaHd,
                                         ByRef PO_ErrMsg As String) As Integer
         Dim R_Ret As Integer = C_ERROR
         Dim SmArgs As New gtypSimeYmdChkArgs
@@ -516,7 +517,7 @@ Module PaymentSlipGenerator
                 PO_HdStruct.TAN_CD = PI_SihaInfo.sihaRec.EIG_TNT_CD '仕入先マスタの営業担当者をセット
             End If
             '使用区分によらず全件から担当者を取得
-            Call FK02.FK02_Search_Tanto(PO_HdStruct.TAN_CD, False, FK02.UsageKind.SiyoAll, "", "")
+            Call FK02.FK02_Search_Tanto(PO_HdStruct.TAN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "")
 
             PO_HdStruct.BUKA_CD = FK02.gusrFK02_Tanto.BUKA_CD '担当者から取得した部課コード
             PO_HdStruct.JIGYOU_CD = FK02.gusrFK02_Tanto.JIGYOU_CD '担当者から取得した事業コード
@@ -557,7 +558,7 @@ Module PaymentSlipGenerator
             PO_HdStruct.SIH_FL = genmShaFl.Mi '処理区分(未処理)
             PO_HdStruct.INPMAN = gstrInpMan   'AppContextモジュールの入力担当者をセット
             PO_HdStruct.CNTER_Sir = -1        '自動生成区分
-            PO_HdStruct.KousinSiji = SlipDataAccess.RevisionAction.Add '更新指示区分(追加)
+            PO_HdStruct.KousinSiji = CLS_D81_Sha.enmKouSiji.Add '更新指示区分(追加)
 
 
             R_Ret = C_NORMAL
@@ -589,8 +590,8 @@ Module PaymentSlipGenerator
     ''' <param name="PO_ErrMsg">[OUT]エラーメッセージ</param>
     ''' <returns>0 : 正常終了</returns>
     Private Function SetShaBdStructForAdd(ByRef PI_SihaInfo As SihaDenInfo,
-                                        ByRef PO_HdStruct As SlipDataAccess.SlipHeader,
-                                        ByRef PO_BdStruct As SlipDataAccess.SlipDetail,
+                                        ByRef PO_HdStruct As CLS_D81_Sha.gtypShaHd,
+                                        ByRef PO_BdStruct As CLS_D81_Sha.gtypShaBd,
                                          PI_DenkuCd As String,
                                          PI_Kin As Decimal,
                                          PI_UtiKaiKin As Decimal,
@@ -751,7 +752,7 @@ Module PaymentSlipGenerator
             PO_BdStruct.CHECK_MK = 0
 
             PO_BdStruct.INPMAN = gstrInpMan         '入力者
-            PO_BdStruct.KousinSiji = SlipDataAccess.RevisionAction.Add '更新指示区分(追加)
+            PO_BdStruct.KousinSiji = CLS_D81_Sha.enmKouSiji.Add '更新指示区分(追加)
 
             R_Ret = C_NORMAL
         Catch ex As Exception
@@ -932,7 +933,7 @@ Module PaymentSlipGenerator
                 ' Inv from the adapter is reported as not-found with no message. Any other failure
                 ' sets a read-error message.
                 If R_Err = Com01Def.Com01Err.Inv Then
-                    RS_State = C_NOTFOUND
+                    RS_State = C_NOTHING
                 Else
                     PO_ErrMsg = "振込料マスタの読み込みに失敗しました。"
                 End If

@@ -56,11 +56,15 @@ Namespace GrapeCity.Win.Editors
         Public Property Tag As Object
         Public Property Visible As Boolean = True
 
-        ''' <summary>The text of the first sub-item.</summary>
-        Public ReadOnly Property Text As String
+        ''' <summary>The text of the first sub-item (setting it sets that sub-item's value).</summary>
+        Public Property Text As String
             Get
                 Return If(SubItems.Count = 0, "", SubItems(0).Text)
             End Get
+            Set(value As String)
+                If SubItems.Count = 0 Then SubItems.Add(New SubItem())
+                SubItems(0).Value = value
+            End Set
         End Property
 
         Public Overrides Function ToString() As String
