@@ -80,6 +80,26 @@ Public Class Com01Tests
     End Sub
 
     <Fact>
+    Public Sub TSql_TopIsNullConvert_AndUpdateFromWithAlias()
+        m_cnn.RunSql("INSERT INTO ZT_COM01_TEST (KAISYA_CD, CD, NM) VALUES ('0001', 'B', NULL)")
+        Dim ds As New DataSet
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.ExecuteAdapter(
+            "SELECT TOP 1 T.CD, ISNULL(T.NM, '') + '*' AS NM, CONVERT(varchar, CONVERT(datetime, '20261214', 112), 111) AS YMD " &
+            "FROM ZT_COM01_TEST AS T WHERE T.CD > 'A' ORDER BY T.CD", ds, ""))
+        Assert.Equal(1, ds.Tables(0).Rows.Count)
+        Assert.Equal("*", CStr(ds.Tables(0).Rows(0)("NM")))
+        Assert.Equal("2026/12/14", CStr(ds.Tables(0).Rows(0)("YMD")))
+
+        Dim cnt As Integer = 0
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql(
+            "UPDATE T SET NM = S.NM FROM ZT_COM01_TEST AS T INNER JOIN ZT_COM01_TEST AS S ON S.KAISYA_CD = T.KAISYA_CD AND S.CD = 'A' WHERE T.CD = 'B'", cnt))
+        Assert.Equal(1, cnt)
+        Dim ds2 As New DataSet
+        m_cnn.ExecuteAdapter("SELECT NM FROM ZT_COM01_TEST WHERE CD = 'B'", ds2, "")
+        Assert.Equal("商品A", CStr(ds2.Tables(0).Rows(0)("NM")))
+    End Sub
+
+    <Fact>
     Public Sub Commit_Keeps_RollBack_Undoes()
         Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.BeginTrans())
         m_cnn.RunSql("INSERT INTO ZT_COM01_TEST (KAISYA_CD, CD) VALUES ('0001', 'B')")
