@@ -34,6 +34,9 @@ Namespace GrapeCity.Win.Editors
         ''' <summary>The value as the input fields write it ("" when there is none).</summary>
         Public Overrides Property Text As String
             Get
+                ' While the shown text is being replaced, the box's own text (Mono's TextBox compares the new
+                ' text with this property before it takes it)
+                If _updating Then Return MyBase.Text
                 If _showingEdit Then Return EditingText(MyBase.Text)
                 Return FormatEdit()
             End Get
