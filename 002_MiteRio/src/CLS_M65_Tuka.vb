@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Data access for the currency master M65_TUKA. Every statement is scoped to the company code
-''' FK01.gstrKaiCd, and all database calls go through m_Com01. Methods return C_RTN_OK on success,
+''' FK01.gstrKaiCd, and all database calls go through m_Com01. Methods return RTN_OK on success,
 ''' 15 for no rows, and negative codes on failure, with the text in PO_ErrMsg.
 ''' </summary>
 Public Class CLS_M65_Tuka
@@ -216,7 +216,7 @@ Public Class CLS_M65_Tuka
             '抽出件数が0件の場合
             If (rtn_com01 = Com01Def.Com01Err.Inv) Then
                 ' 15 marks "no rows" and is distinct from errors (negative) and success
-                ' (C_RTN_OK).
+                ' (RTN_OK).
                 rtn_int = 15
                 ds.Dispose()
                 ds = Nothing
@@ -233,7 +233,7 @@ Public Class CLS_M65_Tuka
 
             ds.Dispose()
             ds = Nothing
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names this method and its class after the
@@ -342,7 +342,7 @@ Public Class CLS_M65_Tuka
                 Exit Try
             End If
 
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
@@ -497,7 +497,7 @@ Public Class CLS_M65_Tuka
 
             ds.Dispose()
             ds = Nothing
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
@@ -579,7 +579,7 @@ Public Class CLS_M65_Tuka
 
             ds.Dispose()
             ds = Nothing
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
@@ -709,7 +709,7 @@ Public Class CLS_M65_Tuka
                 bolCommit = False
             End If
 
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
@@ -720,7 +720,7 @@ Public Class CLS_M65_Tuka
         Finally
             ' A rollback happens only when this method opened the transaction and has not yet
             ' committed. Any early Exit Try leaves rtn_int non-OK and lands here.
-            If (rtn_int <> MstDef.C_RTN_OK) Then
+            If (rtn_int <> RTN_OK) Then
                 If (PI_CanCommit = True) Then
                     If (bolCommit = True) Then
                         m_Com01.RollBack()
@@ -777,7 +777,7 @@ Public Class CLS_M65_Tuka
 
             '更新対象レコードがロックされていることを確認
             intLock = FncLockMyRec(PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
-            If (intLock <> MstDef.C_RTN_OK) Then
+            If (intLock <> RTN_OK) Then
                 rtn_int = intLock
                 Exit Try
             End If
@@ -827,7 +827,7 @@ Public Class CLS_M65_Tuka
                 bolCommit = False
             End If
 
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
@@ -836,7 +836,7 @@ Public Class CLS_M65_Tuka
                         & methodInfo.GetMethod().ReflectedType.ToString() & ControlChars.CrLf _
                         & methodInfo.GetMethod().Name
         Finally
-            If (rtn_int <> MstDef.C_RTN_OK) Then
+            If (rtn_int <> RTN_OK) Then
                 If (PI_CanCommit = True) Then
                     If (bolCommit = True) Then
                         m_Com01.RollBack()
@@ -887,7 +887,7 @@ Public Class CLS_M65_Tuka
             intAns = FncDeleteCheck(PI_Cd, PO_ErrMsg)
             ' The usage check runs before any transaction or lock. A negative result means the
             ' currency is in use or the check failed, and rtn_int stays -255.
-            If (intAns < MstDef.C_RTN_OK) Then
+            If (intAns < RTN_OK) Then
                 Exit Try
             ElseIf (intAns = 15) Then
                 rtn_int = -105
@@ -906,7 +906,7 @@ Public Class CLS_M65_Tuka
 
             '更新対象レコードがロックされていることを確認
             intLock = FncLockMyRec(PI_Cd, PO_ErrMsg, -1)
-            If (intLock <> MstDef.C_RTN_OK) Then
+            If (intLock <> RTN_OK) Then
                 rtn_int = intLock
                 Exit Try
             End If
@@ -935,7 +935,7 @@ Public Class CLS_M65_Tuka
 
             '通貨マスタから削除されていれば他マスタからの削除処理
             intAns = FncDeleteOtherMst(PI_Cd, PO_ErrMsg)
-            If (intAns < MstDef.C_RTN_OK) Then
+            If (intAns < RTN_OK) Then
                 Exit Try
             End If
 
@@ -944,7 +944,7 @@ Public Class CLS_M65_Tuka
                 bolCommit = False
             End If
 
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
@@ -953,7 +953,7 @@ Public Class CLS_M65_Tuka
                         & methodInfo.GetMethod().ReflectedType.ToString() & ControlChars.CrLf _
                         & methodInfo.GetMethod().Name
         Finally
-            If (rtn_int <> MstDef.C_RTN_OK) Then
+            If (rtn_int <> RTN_OK) Then
                 If (PI_CanCommit = True) Then
                     If (bolCommit = True) Then
                         m_Com01.RollBack()
@@ -1040,7 +1040,7 @@ Public Class CLS_M65_Tuka
 
             ds.Dispose()
             ds = Nothing
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
 
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
@@ -1150,7 +1150,7 @@ Public Class CLS_M65_Tuka
             Next
 
             '使用されていなかった場合
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
             Dim methodInfo As StackFrame = currentCallStack.GetFrame(0)
@@ -1247,7 +1247,7 @@ Public Class CLS_M65_Tuka
             Next
 
             '他マスタに存在せず、処理は終了
-            rtn_int = MstDef.C_RTN_OK
+            rtn_int = RTN_OK
         Catch ex As Exception
             Dim currentCallStack As StackTrace = New StackTrace()
             Dim methodInfo As StackFrame = currentCallStack.GetFrame(0)

@@ -2321,26 +2321,26 @@ Exit_Function:
         W_SenkuTbl.nm = "在庫"
         W_listHinSyuBnr.Add(W_SenkuTbl)
 
-        W_SenkuTbl.value = CStr(FKDef.genmHinSyuBnr.Hati)
+        W_SenkuTbl.value = CStr(FKDef.genmHinSyuBnr.Hattyu)
         W_SenkuTbl.nm = "発注"
         W_listHinSyuBnr.Add(W_SenkuTbl)
 
-        W_SenkuTbl.value = CStr(FKDef.genmHinSyuBnr.Seizo)
+        W_SenkuTbl.value = CStr(FKDef.genmHinSyuBnr.Seisan)
         W_SenkuTbl.nm = "生産"
         W_listHinSyuBnr.Add(W_SenkuTbl)
 
-        W_SenkuTbl.value = CStr(FKDef.genmHinSyuBnr.Tasya)
+        W_SenkuTbl.value = CStr(FKDef.genmHinSyuBnr.Sonota)
         W_SenkuTbl.nm = "他"
         W_listHinSyuBnr.Add(W_SenkuTbl)
 
         '使用可否
         W_listHinSyuSiyo = m_listHinSyuSiyo
         W_listHinSyuSiyo.Clear()
-        W_SenkuTbl.value = CStr(FKDef.genmHinSyuSiyo.Siyo)
+        W_SenkuTbl.value = CStr(FKDef.genmHinSyuSiyo.SiyoOn)
         W_SenkuTbl.nm = "使用する"
         W_listHinSyuSiyo.Add(W_SenkuTbl)
 
-        W_SenkuTbl.value = CStr(FKDef.genmHinSyuSiyo.SiyoNasi)
+        W_SenkuTbl.value = CStr(FKDef.genmHinSyuSiyo.SiyoOff)
         W_SenkuTbl.nm = "使用しない"
         W_listHinSyuSiyo.Add(W_SenkuTbl)
 

@@ -263,8 +263,8 @@ ExitPath:
                 .DanSuu = 1                         '段数（段数に応じて行数を繰り返す）
                 .ColCnt_Dsp = 0                     '列数（スプレッド表示範囲に存在する項目の最終端の列INDEX＋１）
                 .ColCnt_All = 0                     '列数（項目定義域を含むスプレッドの全体の列数）
-                ' These counts must match fldId. StrCd to SyoriZumi are the six shown fields, and
-                ' photaSumi is the seventh, kept but hidden. A new enum value needs higher counts
+                ' These counts must match fldId. SEQSK_CD to DENKU_RM are the six shown fields, and
+                ' DENKU_CD is the seventh, kept but hidden. A new enum value needs higher counts
                 ' and a matching branch. Otherwise the loops stop with the mismatch message or go
                 ' past the end of Fld.
                 .FldCnt_Dsp = 6                     '項目数（スプレッド表示範囲に存在する項目数）
@@ -284,7 +284,7 @@ ExitPath:
 
             'スプレッドに表示する項目
             '.Fld(インデックス)には、列挙体fldIdの値を指定する
-            For col = fldId.StrCd To fldId.SyoriZumi
+            For col = fldId.SEQSK_CD To fldId.DENKU_RM
                 With m_SpdInfo.Fld(col)
                     .Initialize()
 
@@ -300,30 +300,30 @@ ExitPath:
 
                     'col値ごとに以降の項目設定
                     Select Case col
-                        Case fldId.StrCd
+                        Case fldId.SEQSK_CD
 
                             '項目固有設定
                             .Retu = 0                                                        '表示列（0～列数-1）
                             .CellStyleNm = C_STYLENAME_TEXT                                  'セルのスタイル。標準として使用されているスタイル名を指定する。特殊な場合、個別に要設定。
                             .ValueAsNewRow = ""                                              '新規行の規定値
-                        Case fldId.StrNm
+                        Case fldId.SEQSK_RM
                             .Retu = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.RstKsKnKmkShu
+                        Case fldId.JIGYOU_RM
                             .Retu = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.NakKin
+                        Case fldId.SEIQ_KIN
                             .Retu = 3
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case fldId.NrgsKin
+                        Case fldId.FURIKAE_KIN
                             .Retu = 4
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
                             .CanEditAsNewRow = True
-                        Case fldId.SyoriZumi
+                        Case fldId.DENKU_RM
                             .Retu = 5
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
@@ -349,11 +349,11 @@ ExitPath:
             Dim dan As Integer
             ' Hidden fields start in the first column after the shown ones. dan starts at -1, so
             ' the first pass lands on dan 0 without moving. Each later field moves one column
-            ' right. For example, with ColCnt_Dsp 6, photaSumi goes to column 6 and ColCnt_All
+            ' right. For example, with ColCnt_Dsp 6, DENKU_CD goes to column 6 and ColCnt_All
             ' becomes 7.
             retu = m_SpdInfo.ColCnt_Dsp
             dan = -1
-            For col = fldId.SyoriZumi + 1 To fldId.photaSumi
+            For col = fldId.DENKU_RM + 1 To fldId.DENKU_CD
                 '表示位置（段数を超えたら次の列へ）
                 dan = dan + 1
                 ' The test dan > 0 assumes a single row level. It has to follow DanSuu if that
@@ -380,7 +380,7 @@ ExitPath:
                     .CanEditAsNewRow = False              '新規行のセルを編集可とするか否か
 
                     'col値ごとに以降の項目設定
-                    If col = fldId.photaSumi Then
+                    If col = fldId.DENKU_CD Then
                         .CellStyleNm = C_STYLENAME_TEXT                                      'セルのスタイル。標準として使用されているスタイル名を指定する。特殊な場合、個別に要設定。
                         .ValueAsNewRow = ""                                                  '新規行の規定値
                     Else
@@ -492,7 +492,7 @@ ExitPath:
             Next
 
             'スプレッドに表示する項目について、表示列（見出し行を含む）をスタートとし列数分をの表示設定を行う。
-            For i = fldId.StrCd To fldId.SyoriZumi
+            For i = fldId.SEQSK_CD To fldId.DENKU_RM
                 With m_SpdInfo.Fld(i)
                     If .IsDisp = True Then
                         ' A field that spans several columns marks each of them. Retu + ColSpan
@@ -836,7 +836,7 @@ ExitPath:
     End Sub
 
     ''' <summary>
-    ''' Only NrgsKin gets an editor. Every other field, and any cell that GetCellState_Editable
+    ''' Only FURIKAE_KIN gets an editor. Every other field, and any cell that GetCellState_Editable
     ''' reports as not editable, leaves m_curEditor as Nothing.
     ''' </summary>
     Private Sub SetEditor()
@@ -863,7 +863,7 @@ ExitPath:
 
                     '項目INDEXで編集コントロールの分岐
                     Select Case fldIdx
-                        Case CInt(fldId.NrgsKin)
+                        Case CInt(fldId.FURIKAE_KIN)
 
                             ''CIS用にVB6の時と同じにする（OUTPUTは11、DISPは12）
                             With txtEditorNum

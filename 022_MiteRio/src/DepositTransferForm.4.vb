@@ -160,8 +160,8 @@ Partial Public Class DepositTransferForm
                 Select Case SPDFLD_IDX
                     ' Only 振替額 is written back, and only decNum is used. Any other editor field
                     ' falls through to the error below.
-                    Case CInt(SPDxxx.振替額)
-                        With m_SpdInfo.Fld(SPDxxx.振替額)
+                    Case CInt(fldId.FURIKAE_KIN)
+                        With m_SpdInfo.Fld(fldId.FURIKAE_KIN)
                             SpdComm.SetCellValue_Decimal(spd1_Main _
                                                 , rowDan1 + .Dan, .Retu, decNum, blnUpd)
                         End With
@@ -421,20 +421,20 @@ Partial Public Class DepositTransferForm
                 SpdComm2.GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, FldIdx, FldNum)
                 ' 項目インデックスによる判別
                 Select Case FldIdx
-                    Case SPDxxx.得意先CD
+                    Case fldId.SEQSK_CD
                         Setumei = "【請求先ｺｰﾄﾞ】請求先コードです"
-                    Case SPDxxx.得意先略名
+                    Case fldId.SEQSK_RM
                         Setumei = "【請求先略名】請求先略名です"
-                    Case SPDxxx.事業所
+                    Case fldId.JIGYOU_RM
                         Setumei = "【事業所】この請求先の営業担当者が所属する事業所略名です"
-                    Case SPDxxx.請求額
+                    Case fldId.SEIQ_KIN
                         ' The cut-off date text is captured when the description is built. It does
                         ' not follow later edits until this method runs again.
                         Setumei = "【請求額】この請求先への請求締切日(" & BillingDateEditor.DisplayText _
                                  & ")での請求額です"
-                    Case SPDxxx.振替額
+                    Case fldId.FURIKAE_KIN
                         Setumei = "【振替額】この請求先に振替する入金額です"
-                    Case SPDxxx.伝区
+                    Case fldId.DENKU_RM
                         Setumei = "【伝区】作成する入金振替伝票の伝区です"
                 End Select
                 lblSetumei.Text = Setumei

@@ -247,7 +247,7 @@ ExitPath:
 
             ' A non-zero result means nothing was chosen; the function then returns -255 without a
             ' message box, because lc_Msg stays empty.
-            If ShowSansyo(Me, "伝票No", colStyles, lst_Datas, PO_SelIdx) <> 0 Then
+            If FK05.ShowSansyo(Me, "伝票No", colStyles, lst_Datas, PO_SelIdx) <> 0 Then
                 GoTo ExitPath
             End If
 

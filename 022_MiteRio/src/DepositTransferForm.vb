@@ -36,6 +36,11 @@ Partial Public Class DepositTransferForm
     Private Const C_SEQSUI_PGID As String = "LU14"
     Private Const C_SEQSUI_EXENAME As String = "FkHb_LU14.exe"
 
+    '戻り値
+    Private Const RTN_USEDBYOTHER As Integer = -100      '他端末で更新済み（ロック時のカウンタ不一致）
+    Private Const RTN_WARN As Integer = -150             '対象データなし（割込みで削除済み）
+    Private Const RTN_USINGOTHERPG As Integer = 15       '参照先の画面が表示中／起動待ち
+
     'スプレッドのスタイル名
     Private Const C_STYLENAME_CHK As String = "styChk"
     Private Const C_STYLENAME_TEXT As String = "styText"

@@ -125,7 +125,7 @@ Public Module ReceiptLookup
             TEKI_NM1 = ""
             TEKI_NM2 = ""
             TOTAL_KIN = 0
-            LOG_FL = genmLogKbn.Original
+            LOG_FL = genmLogKbn.Cur
             TOKSK_RM = ""
             TAN_RM = ""
             NYUKIN_GRP_KBN = ""
@@ -538,9 +538,9 @@ Public Module ReceiptLookup
 
                 'ログフラグ値確定指定時にWHERE追加
                 sbSql.AppendLine("WHERE ")
-                ' The history part takes only rows whose LOG_FL equals genmLogKbn.Notused.
+                ' The history part takes only rows whose LOG_FL equals genmLogKbn.Delete (deleted slips; the live table holds the rest).
                 If loopCnt <> 0 Then '通常データは除外　BdはNoneだから
-                    sbSql.AppendLine(" NH.LOG_FL = " & CType(genmLogKbn.Notused, Integer) & " AND ")
+                    sbSql.AppendLine(" NH.LOG_FL = " & CType(genmLogKbn.Delete, Integer) & " AND ")
                 End If
                 '得意先CD指定時にWHERE追加
                 If m_JokenFk03Nyk.TOKSK_CD.Trim <> "" Then

@@ -287,21 +287,22 @@ Exit_Function:
         Dim iKeizokuDayOfWeek As Integer = -255
 
         ' If no weekday label matches, -255 is the value compared with SIME_YMD1.
+        ' Monday is 91 through Sunday 97 (the weekday codes of SIME_YMD1, as in FK26).
         Select Case GetWeekDay(Com06_DayFmt(Com06_99toDD(gusrFK26_Joken.SimeYmd)))
             Case "(月)"
-                iKeizokuDayOfWeek = enmJIS.Getsuyoubi
+                iKeizokuDayOfWeek = 91
             Case "(火)"
-                iKeizokuDayOfWeek = enmJIS.Kayoubi
+                iKeizokuDayOfWeek = 92
             Case "(水)"
-                iKeizokuDayOfWeek = enmJIS.Suiyoubi
+                iKeizokuDayOfWeek = 93
             Case "(木)"
-                iKeizokuDayOfWeek = enmJIS.Mokuyoubi
+                iKeizokuDayOfWeek = 94
             Case "(金)"
-                iKeizokuDayOfWeek = enmJIS.Kinyoubi
+                iKeizokuDayOfWeek = 95
             Case "(土)"
-                iKeizokuDayOfWeek = enmJIS.Donyoubi
+                iKeizokuDayOfWeek = 96
             Case "(日)"
-                iKeizokuDayOfWeek = enmJIS.Nichiyoubi
+                iKeizokuDayOfWeek = 97
         End Select
 
         SBSql.Length = 0
@@ -331,7 +332,7 @@ Exit_Function:
         SBSql.AppendLine(" M42.SIHSK_CD = M42.SIRSK_CD AND ")
         SBSql.AppendLine(" M42.SIYO_KBN = 1 AND ")
         SBSql.AppendLine(" M42.GENKAKE_FL = 1 AND ")
-        SBSql.AppendLine(" M42.SIME_TYPE IN (" & enmSime.Zenjitu & ", " & enmSime.Bango & ") AND ")
+        SBSql.AppendLine(" M42.SIME_TYPE IN (" & genmSimeType.Tuki & ", " & genmSimeType.Syu & ") AND ")
         SBSql.AppendLine(" ((M42.SIME_YMD1 = " & CStr(iKeizokuDayOfWeek) & ") OR (M42.SIME_YMD1 = " & iKeizokuYMD & ") OR (M42.SIME_YMD2 = " & iKeizokuYMD & ") OR (M42.SIME_YMD3 = " & iKeizokuYMD & ")) AND ")
         SBSql.AppendLine(" M42.KAISYA_CD = '" & gstrKaiCd & "' ")
         SBSql.AppendLine(" )")
@@ -349,7 +350,7 @@ Exit_Function:
         SBSql.AppendLine(" D31.KEIJO_FL = 1 AND ")
         SBSql.AppendLine(" D31.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
         SBSql.AppendLine(" M42.SIYO_KBN = 1 AND ")
-        SBSql.AppendLine(" M42.SIME_TYPE IN (" & enmSime.Zenjitu & ", " & enmSime.Bango & ") AND ")
+        SBSql.AppendLine(" M42.SIME_TYPE IN (" & genmSimeType.Tuki & ", " & genmSimeType.Syu & ") AND ")
         SBSql.AppendLine(" D31.KAISYA_CD = '" & gstrKaiCd & "' ")
         SBSql.AppendLine("GROUP BY ")
         SBSql.AppendLine(" D31.KAISYA_CD, D31.SIHSK_CD ")
@@ -740,7 +741,7 @@ Exit_Function:
             SBSql.AppendLine(" INNER JOIN D32_SIR_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
             SBSql.AppendLine(" INNER JOIN M42_SIRSK AS SK ON SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & gstrKaiCd & "' ")
             SBSql.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
-            SBSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & enmZeiBun.Soto & " OR ZE.ZEIBUN = " & enmZeiBun.Uti & ") ")
+            SBSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & genmZeibun.Sir & " OR ZE.ZEIBUN = " & genmZeibun.Sir & ") ")
             SBSql.AppendLine(" LEFT JOIN M29_TANTO AS TN ON TN.TAN_CD = H.TAN_CD AND TN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             SBSql.AppendLine(" LEFT JOIN M10_SIRSK_HIN_INSATU AS INS ON INS.SIRSK_CD = H.SIRSK_CD AND INS.HIN_CD = B.HIN_CD AND INS.KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -842,7 +843,7 @@ Exit_Function:
             SBSql.AppendLine(" INNER JOIN D82_SHA_BD AS B ON B.DATA_NO = H.DATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
             SBSql.AppendLine(" INNER JOIN M42_SIRSK AS SK ON SK.SIRSK_CD = H.SIRSK_CD AND SK.KAISYA_CD = '" & gstrKaiCd & "' ")
             SBSql.AppendLine(" LEFT JOIN C06_DENKU AS DN ON DN.DENKU_CD = B.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
-            SBSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & enmZeiBun.Soto & " OR ZE.ZEIBUN = " & enmZeiBun.Uti & ") ")
+            SBSql.AppendLine(" LEFT JOIN M01_KAZEI_HD AS ZE ON ZE.KAZEI = B.KAZEI_CD AND ( ZE.ZEIBUN = " & genmZeibun.Sir & " OR ZE.ZEIBUN = " & genmZeibun.Sir & ") ")
 
             SBSql.AppendLine(" LEFT JOIN M24_KOZA AS KZ ON KZ.KOZA_CD = B.KOZA_CD AND KZ.KAISYA_CD = '" & gstrKaiCd & "' ")
 

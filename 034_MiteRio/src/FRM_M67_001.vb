@@ -1878,8 +1878,8 @@ Public Class FRM_M67_001
 
                 ' When checked, only products flagged as in use are searched. When unchecked, no
                 ' use condition is applied.
-                .HinSiyoKbn = IIf(chkSiyoOn.Checked = True, MstDef.defFindSiyoKbn.FindOnly_SiyoSu,
-                                                               MstDef.defFindSiyoKbn.NoCondition)
+                .HinSiyoKbn = IIf(chkSiyoOn.Checked = True, MstDef.defFindSiyoKbn.SiyoOn,
+                                                               MstDef.defFindSiyoKbn.All)
                 .HinNm_Like = txtHinNm_Like.Text.Trim
 
                 '商品分類

@@ -89,7 +89,7 @@ Public Class FRM_M67_002
         MDL_M67_Main.m_clsTukaTnk.m_Joken.HinCd1 = Me.txtHinCd_Fr.Text.Trim
         MDL_M67_Main.m_clsTukaTnk.m_Joken.HinCd2 = Me.txtHinCd_To.Text.Trim
         ' Checked excludes products marked not in use, and unchecked asks for all.
-        MDL_M67_Main.m_clsTukaTnk.m_Joken.HinSiyoKbn = If(chkSiyoOn.Checked = True, defFindSiyoKbn.SiyoOn, defFindSiyoKbn.SiyoAll) ' && V3.6
+        MDL_M67_Main.m_clsTukaTnk.m_Joken.HinSiyoKbn = If(chkSiyoOn.Checked = True, defFindSiyoKbn.SiyoOn, defFindSiyoKbn.All) ' && V3.6
         MDL_M67_Main.m_clsTukaTnk.m_Joken.HinNm_Like = Me.txtHinNm_Like.Text.Trim
         MDL_M67_Main.m_clsTukaTnk.m_Joken.HinBnrCd1 = Me.txtHinBnrCd1.Text.Trim
         MDL_M67_Main.m_clsTukaTnk.m_Joken.HinBnrCd2 = Me.txtHinBnrCd2.Text.Trim
@@ -105,7 +105,7 @@ Public Class FRM_M67_002
     ' V6.0.0 不要変数を削除
     Private Sub btnExcel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExcel.Click, btnText.Click
         Dim errMsg As String = ""
-        Dim selForm As FRM_FK09_001 = Nothing
+        Dim selForm As MasterOutputForm = Nothing
 
         Try
             If Com05_CheckFileExist(FK01.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
@@ -117,10 +117,10 @@ Public Class FRM_M67_002
             ' One handler serves both buttons and picks the path by control name, so renaming
             ' btnExcel sends its clicks down the text path.
             If DirectCast(sender, Control).Name = "btnExcel" Then
-                selForm = New FRM_FK09_001(defMstOutListType.Excel _
+                selForm = New MasterOutputForm(defMstOutListType.Excel _
                                         , "通貨別単価")
             Else
-                selForm = New FRM_FK09_001(defMstOutListType.Text _
+                selForm = New MasterOutputForm(defMstOutListType.Text _
                                         , "通貨別単価")
             End If
 
@@ -155,7 +155,7 @@ Public Class FRM_M67_002
                 'ログ出力
                 FK01_WriteOpeLog("テキスト", "通貨コード: " & txtTukaCd.Text)
                 ' && V8.0 't挿入
-                If MakeTxt(selForm.m_SelCol, selForm.m_FileName, selForm.m_ColTitle, selForm.m_Kugiri, selForm.m_Kakomi, errMsg) < 0 Then
+                If MakeTxt(selForm.m_SelCol, selForm.m_FileName, selForm.m_ColTitle, selForm.Delimiter, selForm.m_Kakomi, errMsg) < 0 Then
                     Exit Sub
                 Else
                     MessageBox.Show("出力しました", "通貨別単価登録", MessageBoxButtons.OK)

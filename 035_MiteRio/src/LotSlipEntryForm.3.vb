@@ -52,7 +52,7 @@ Partial Public Class LotSlipEntryForm
                 .FldCnt_Dsp = 20                                                        '(項目数)単一表示項目の数
                 .FldCnt_All = 21                                                       '(項目数)単一表示項目＋隠し項目の数
                 ' Fld holds indices 0 to 20. Indices 0 to 19 are the displayed fields and 20 is
-                ' the hidden KANRYOU_FLG. Raising FldCnt_All without adding a case in the hidden
+                ' the hidden Dummy. Raising FldCnt_All without adding a case in the hidden
                 ' loop ends in its error branch.
                 ReDim .Fld(.FldCnt_All - 1)
                 '新規行追加時のCELL設定
@@ -79,22 +79,22 @@ Partial Public Class LotSlipEntryForm
                 'スプレッド上の位置、表示形式、書式変換を設定
                 Select Case CType(i, fldId)
                     ' Each case sets a column (Retu) and a tier (Dan). Fields sharing a Retu stack
-                    ' in one column, e.g. SEIHIN_TOUROKU_BI above SEIHIN_TOUROKU_SU at column 4.
-                    Case fldId.MIJISSEKI_KBN                                            '未実績表示
+                    ' in one column, e.g. LOT_NO above LOT_RENBAN at column 4.
+                    Case fldId.DENKU_RM                                            '未実績表示
                         With m_SpdInfo.Fld(i)
                             .Retu = 0
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.SEIHIN_TOUROKU_NO            '製品登録番号
+                    Case fldId.HIN_CD            '製品登録番号
                         With m_SpdInfo.Fld(i)
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.TBL_HAMBUN                   '変更テーブル
+                    Case fldId.HIN_NM1                   '変更テーブル
                         With m_SpdInfo.Fld(i)
                             .Retu = 1
                             .Dan = 1
@@ -102,35 +102,35 @@ Partial Public Class LotSlipEntryForm
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.SEIHIN_JOUTAI                '状態
+                    Case fldId.KIKAKU                '状態
                         With m_SpdInfo.Fld(i)
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.SEIHIN_UKETORI_BI            '受取日
+                    Case fldId.SOUKO_CD            '受取日
                         With m_SpdInfo.Fld(i)
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.SEIHIN_UKETORI_NO            '受取番号
+                    Case fldId.SOUKO_RM            '受取番号
                         With m_SpdInfo.Fld(i)
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.SEIHIN_TOUROKU_BI            '登録日
+                    Case fldId.LOT_NO            '登録日
                         With m_SpdInfo.Fld(i)
                             .Retu = 4
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.SEIHIN_TOUROKU_SU            '登録時製品数
+                    Case fldId.LOT_RENBAN            '登録時製品数
                         With m_SpdInfo.Fld(i)
                             .Retu = 4
                             .Dan = 1
@@ -140,77 +140,77 @@ Partial Public Class LotSlipEntryForm
                             ' checkbox.
                             .ValueAsNewRow = 0
                         End With
-                    Case fldId.SEIHIN_KIGEN_BI              '有効期限
+                    Case fldId.SELL_BY_YMD              '有効期限
                         With m_SpdInfo.Fld(i)
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.HIZUKE_UCHIWAKE              '更新区分
+                    Case fldId.G_TANKA_FL              '更新区分
                         With m_SpdInfo.Fld(i)
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.GENZAI_SURYOU_SU             '数量
+                    Case fldId.KOUSEI_SUR             '数量
                         With m_SpdInfo.Fld(i)
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
                         End With
-                    Case fldId.GENZAI_SURYOU_TANI           '単位
+                    Case fldId.SUR           '単位
                         With m_SpdInfo.Fld(i)
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
                         End With
-                    Case fldId.GENZAI_SURYOU_KG_TANI        '単位（ｋｇ）
+                    Case fldId.TANI_NM        '単位（ｋｇ）
                         With m_SpdInfo.Fld(i)
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.GENZAI_JYURYOU_JYURLYOU      '重量
+                    Case fldId.KOUSEI_JUR      '重量
                         With m_SpdInfo.Fld(i)
                             .Retu = 9
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
                         End With
-                    Case fldId.GENZAI_JYURYOU_TANI          '単位（ｋｇ）
+                    Case fldId.JUR          '単位（ｋｇ）
                         With m_SpdInfo.Fld(i)
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
                         End With
-                    Case fldId.KIJUN_TANKA                  '標準単価（元単位）
+                    Case fldId.TANKA                  '標準単価（元単位）
                         With m_SpdInfo.Fld(i)
                             .Retu = 10
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
                         End With
-                    Case fldId.SEIHIN_GENKA                 '製品原価
+                    Case fldId.KIN                 '製品原価
                         With m_SpdInfo.Fld(i)
                             .Retu = 11
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
                         End With
-                    Case fldId.SHISAKUHIN_NO                '試作品番
+                    Case fldId.BIKOU                '試作品番
                         With m_SpdInfo.Fld(i)
                             .Retu = 12
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                         End With
-                    Case fldId.SHISAKUHIN_ZAIKO_SU          '試作品在庫数
+                    Case fldId.BIKOU2          '試作品在庫数
                         With m_SpdInfo.Fld(i)
                             .Retu = 12
                             .Dan = 1
@@ -218,7 +218,7 @@ Partial Public Class LotSlipEntryForm
                             .ValueAsNewRow = ""
                         End With
 
-                    Case fldId.SEIHIN_HANNOU_FLG            '成品反応フラグ
+                    Case fldId.CHECK_MK            '成品反応フラグ
                         With m_SpdInfo.Fld(i)
                             .Retu = 13
                             .Dan = 0
@@ -243,7 +243,7 @@ Partial Public Class LotSlipEntryForm
             Dim r As Integer = m_SpdInfo.ColCnt_Dsp     'スプレッドシートの現在の列数
             ' Starting at -1 makes the first increment put the first hidden field at tier 0 of
             ' column ColCnt_Dsp, the first column past the displayed ones. For example, with
-            ' ColCnt_Dsp = 14, KANRYOU_FLG lands at column 14, tier 0, and ColCnt_All becomes 15.
+            ' ColCnt_Dsp = 14, Dummy lands at column 14, tier 0, and ColCnt_All becomes 15.
             Dim d As Integer = -1                       '段組上の位置（あらかじめプラス１しておく）
 
             '隠し項目の属性を設定
@@ -275,9 +275,9 @@ Partial Public Class LotSlipEntryForm
                 End With
 
                 Select Case CType(i, fldId)
-                    ' KANRYOU_FLG is the only hidden field. Any other index past FldCnt_Dsp
+                    ' Dummy is the only hidden field. Any other index past FldCnt_Dsp
                     ' reaches the error branch.
-                    Case fldId.KANRYOU_FLG                                '完了フラグ（隠し項目）
+                    Case fldId.Dummy                                '完了フラグ（隠し項目）
                         '（明細を一括表示する場合は、不要のため表示OFF）
                         '行数が少ない場合は不要かもしれないが、移行を考慮して残しておく
                         With m_SpdInfo.Fld(i)
@@ -378,8 +378,8 @@ Exit_Function:
             PO_ErrMsg = ""
 
             'ヘッダー図番表示
-            With m_SpdInfo.Fld(fldId.SEIHIN_JOUTAI)
-                ' The title for SEIHIN_JOUTAI is taken from FK01.gstrKIKAKU_TITLE at run time,
+            With m_SpdInfo.Fld(fldId.KIKAKU)
+                ' The title for KIKAKU is taken from FK01.gstrKIKAKU_TITLE at run time,
                 ' placed in header row Dan and column Retu of that field.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
             End With
@@ -388,12 +388,12 @@ Exit_Function:
             If Not FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                 lblSouko_Title.Visible = False                      '棚名固定ラベル
                 lblSoukoRm.Visible = False
-                With m_SpdInfo.Fld(fldId.SEIHIN_UKETORI_BI)
+                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(fldId.SEIHIN_UKETORI_NO)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -564,10 +564,10 @@ Exit_Function:
                 For i = 0 To blnColALLUse.Length - 1
                     blnColALLUse(i) = False
                 Next
-                ' The upper bound assumes SEIHIN_HANNOU_FLG is the last displayed field. Hidden
+                ' The upper bound assumes CHECK_MK is the last displayed field. Hidden
                 ' fields sit at column ColCnt_Dsp and above, past the end of blnColALLUse, so
                 ' including them would index out of range.
-                For i = 0 To fldId.SEIHIN_HANNOU_FLG
+                For i = 0 To fldId.CHECK_MK
                     With m_SpdInfo.Fld(i)
                         If .IsDisp = True Then
                             For j = .Retu To .Retu + .ColSpan - 1

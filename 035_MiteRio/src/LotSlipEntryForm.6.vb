@@ -253,7 +253,7 @@ Partial Public Class LotSlipEntryForm
                     Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Drawing.Color.Red
-                    Case FKDef.genmLogKbn.Ribirth
+                    Case FKDef.genmLogKbn.Cur
                         .Text = "現在"
                         .ForeColor = Drawing.Color.Black
                     Case Else

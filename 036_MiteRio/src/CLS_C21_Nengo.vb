@@ -35,7 +35,7 @@ Public Class CLS_C21_Nengo
     ''' <returns></returns>
     Public Function GetOneNengo(ByVal PI_Ymd As String, ByRef PO_Struct As gtypNengo, ByRef PO_ErrMsg As String) As Integer
 
-        GetOneNengo = PROC_ERR
+        GetOneNengo = RTN_ERR
 
         Dim wsql As String
         Dim wComErr As Com01Def.Com01Err
@@ -57,7 +57,7 @@ Public Class CLS_C21_Nengo
             wComErr = m_Com01.ExecuteAdapter(wsql, w_ds, "")
             If wComErr <> Com01Def.Com01Err.Ok Then
 
-                ' Inv comes back as 15 with PO_ErrMsg left empty. Other failures return PROC_ERR
+                ' Inv comes back as 15 with PO_ErrMsg left empty. Other failures return RTN_ERR
                 ' with a message.
                 If wComErr = Com01Def.Com01Err.Inv Then
                     Return 15
@@ -70,11 +70,11 @@ Public Class CLS_C21_Nengo
 
             With w_ds.Tables(0)
                 ' Only the first row is used, so if eras overlap the earliest START_YMD wins. An
-                ' empty result makes Rows(0) throw, which ends in the Catch with PROC_ERR.
+                ' empty result makes Rows(0) throw, which ends in the Catch with RTN_ERR.
                 SetToStructNengo(.Rows(0), PO_Struct)
             End With
 
-            GetOneNengo = PROC_OK
+            GetOneNengo = RTN_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message ends with this class and method name.
@@ -100,7 +100,7 @@ Public Class CLS_C21_Nengo
     ''' <returns></returns>
     Public Function GetNengoLst(ByRef PO_DataList As List(Of gtypNengo), ByRef PO_ErrMsg As String) As Integer
 
-        GetNengoLst = PROC_ERR
+        GetNengoLst = RTN_ERR
 
         Dim wsql As String
         Dim wComErr As Com01Def.Com01Err
@@ -142,7 +142,7 @@ Public Class CLS_C21_Nengo
                 Next i
             End With
 
-            GetNengoLst = PROC_OK
+            GetNengoLst = RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -254,7 +254,7 @@ Public Class CLS_C21_Nengo
     ''' <remarks>このモジュールのように構造体に固定配列・可変配列を含む場合、このメソッドを使ってはいけない</remarks>
     Public Function CopyNengoStruct(ByRef PI_Struct1 As gtypNengo, ByRef PO_Struct2 As gtypNengo, ByRef PO_ErrMsg As String) As Integer
 
-        CopyNengoStruct = PROC_ERR
+        CopyNengoStruct = RTN_ERR
 
         Try
             PO_ErrMsg = ""
@@ -267,7 +267,7 @@ Public Class CLS_C21_Nengo
             PO_Struct2.START_YMD = PI_Struct1.START_YMD
             PO_Struct2.END_YMD = PI_Struct1.END_YMD
 
-            CopyNengoStruct = PROC_OK
+            CopyNengoStruct = RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -285,7 +285,7 @@ Public Class CLS_C21_Nengo
     ''' <returns></returns>
     Public Function InsertOneNengo(ByRef PI_Struct As gtypNengo, ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        InsertOneNengo = PROC_ERR
+        InsertOneNengo = RTN_ERR
 
         Dim bTrn As Boolean = False
 
@@ -307,14 +307,14 @@ Public Class CLS_C21_Nengo
             '-----------------------------------------------------
             ' 年号データ登録
             '-----------------------------------------------------
-            If Insert_C21_Nengo(PI_Struct, PO_ErrMsg) <> PROC_OK Then Exit Function
+            If Insert_C21_Nengo(PI_Struct, PO_ErrMsg) <> RTN_OK Then Exit Function
 
             If PI_CanCommit Then
                 m_Com01.Commit()
                 bTrn = False
             End If
 
-            InsertOneNengo = PROC_OK
+            InsertOneNengo = RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -338,7 +338,7 @@ Public Class CLS_C21_Nengo
     ''' <returns></returns>
     Public Function Delete_C21_Nengo(ByVal PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
 
-        Delete_C21_Nengo = PROC_ERR
+        Delete_C21_Nengo = RTN_ERR
 
         Dim wComErr As Com01Def.Com01Err
         Dim wLockErr As Integer
@@ -362,10 +362,10 @@ Public Class CLS_C21_Nengo
             wLockErr = Lock_C21_Nengo(PO_ErrMsg)
             If (wLockErr = -150) OrElse (wLockErr = -100) Then
                 ' -150 and -100 are passed back as the return value. Any other lock failure
-                ' returns PROC_ERR with the lock's message.
+                ' returns RTN_ERR with the lock's message.
                 Delete_C21_Nengo = wLockErr
                 Exit Function
-            ElseIf wLockErr = PROC_OK Then
+            ElseIf wLockErr = RTN_OK Then
             Else
                 Exit Function
             End If
@@ -391,7 +391,7 @@ Public Class CLS_C21_Nengo
                 bTrn = False
             End If
 
-            Delete_C21_Nengo = PROC_OK
+            Delete_C21_Nengo = RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -409,11 +409,11 @@ Public Class CLS_C21_Nengo
     End Function
 
     ''' <summary>
-    ''' Takes update locks on every C21_NENGO row. Returns PROC_OK, or PROC_ERR with a message.
+    ''' Takes update locks on every C21_NENGO row. Returns RTN_OK, or RTN_ERR with a message.
     ''' </summary>
     Public Function Lock_C21_Nengo(ByRef PO_ErrMsg As String) As Integer
 
-        Lock_C21_Nengo = PROC_ERR
+        Lock_C21_Nengo = RTN_ERR
 
         Dim wsql As String
         Dim wComErr As Com01Def.Com01Err
@@ -442,7 +442,7 @@ Public Class CLS_C21_Nengo
                 Exit Function
             End If
 
-            Lock_C21_Nengo = PROC_OK
+            Lock_C21_Nengo = RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -469,7 +469,7 @@ Public Class CLS_C21_Nengo
 
         ' Opens no transaction of its own. Callers that want commit or rollback go through
         ' InsertOneNengo.
-        Insert_C21_Nengo = PROC_ERR
+        Insert_C21_Nengo = RTN_ERR
 
         Dim wComErr As Com01Def.Com01Err
         Dim wSb As New System.Text.StringBuilder
@@ -527,7 +527,7 @@ Public Class CLS_C21_Nengo
                 End If
             End With
 
-            Insert_C21_Nengo = PROC_OK
+            Insert_C21_Nengo = RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -667,7 +667,7 @@ Public Class CLS_C21_Nengo
     ''' </remarks>
     Public Function WarekiYmd_ToSeirekiYmd(ByVal PI_WarekiYMD As String, ByRef PO_SeirekiYMD As String, ByRef PO_ErrMsg As String) As Integer
 
-        WarekiYmd_ToSeirekiYmd = PROC_ERR
+        WarekiYmd_ToSeirekiYmd = RTN_ERR
 
         Dim wNow As String = ""
         Dim wWareki As String = ""
@@ -750,7 +750,7 @@ Public Class CLS_C21_Nengo
                 Exit Function
             End Try
 
-            WarekiYmd_ToSeirekiYmd = PROC_OK
+            WarekiYmd_ToSeirekiYmd = RTN_OK
 
         Catch ex As Exception
             Dim sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

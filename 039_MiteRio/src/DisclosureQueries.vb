@@ -12,7 +12,7 @@ Imports MailKit
 Module DisclosureQueries
     '公開設定用DB構造体
     Structure gtypWRChoboKokai
-        Dim KOKAI_KBN As FKDef.DisclosureKbn   '公開区分
+        Dim KOKAI_KBN As FKDef.genmWRKokaiKbn   '公開区分
         Dim STATUS As FKDef.genmWRStatus        '有効・無効
         Dim T_KBN As String                     '取引区分
         Dim CHOBO_ID As String                  '帳簿ＩＤ
@@ -49,7 +49,7 @@ Module DisclosureQueries
         Public Sub Initialize()
             ' A fresh record is unpublished, invalid and marked Skip, so SetToDataTable leaves it
             ' out until KOKAI_KBN is set to Kokai.
-            KOKAI_KBN = FKDef.DisclosureKbn.Hikokai
+            KOKAI_KBN = FKDef.genmWRKokaiKbn.Hikokai
             STATUS = FKDef.genmWRStatus.Muko
             T_KBN = ""
             CHOBO_ID = ""
@@ -87,7 +87,7 @@ Module DisclosureQueries
 
     '検索条件
     Structure Joken
-        Dim KokaiKbn As FKDef.DisclosureKbn
+        Dim KokaiKbn As FKDef.genmWRKokaiKbn
         Dim Status As FKDef.genmWRStatus
         Dim TorihikiKbn As String
         Dim HYmdFr As String
@@ -109,7 +109,7 @@ Module DisclosureQueries
         Public Sub Initialize()
             ' The default search lists unpublished, valid documents. Because TeisiFukumu is False,
             ' it also keeps only users whose TOKSK_SIYO_KBN is '1'.
-            KokaiKbn = FKDef.DisclosureKbn.Hikokai
+            KokaiKbn = FKDef.genmWRKokaiKbn.Hikokai
             Status = FKDef.genmWRStatus.Yuko
             TorihikiKbn = ""
             HYmdFr = ""
@@ -254,7 +254,7 @@ Module DisclosureQueries
         ' this block closes the chain. That condition must stay last and always be present.
         With m_Joken
             '公開区分
-            If .KokaiKbn <> FKDef.DisclosureKbn.All Then
+            If .KokaiKbn <> FKDef.genmWRKokaiKbn.All Then
                 ' The enum is written as its integer inside quotes, e.g. '1'. All adds no
                 ' condition.
                 stbSQL.AppendLine(" WR11.KOKAI_KBN = '" & CInt(.KokaiKbn) & "' AND ")
@@ -371,7 +371,7 @@ Module DisclosureQueries
         ' These column names differ from those MakeSqlRead_WR returns, so the row must come from a
         ' table that uses them. CType of DBNull to String throws, so each column read must be
         ' non-null. T_YMD and DATA_NO are kept untrimmed.
-        PO_Struct.KOKAI_KBN = CType(r("KokaiKbn"), FKDef.DisclosureKbn)
+        PO_Struct.KOKAI_KBN = CType(r("KokaiKbn"), FKDef.genmWRKokaiKbn)
         PO_Struct.STATUS = CType(r("StatusFl"), FKDef.genmWRStatus)
         PO_Struct.T_KBN = CType(r("TorihikiKbn"), String).Trim
         PO_Struct.CHOBO_ID = CType(r("ChoboId"), String).Trim
@@ -425,7 +425,7 @@ Module DisclosureQueries
         ' so none may be Nothing.
         For i As Integer = 0 To PI_list.Count - 1
             If PI_list.Item(i).KousinSiji <> MstDef.defKousin.Del Then
-                If PI_list.Item(i).KOKAI_KBN = FKDef.DisclosureKbn.Kokai Then
+                If PI_list.Item(i).KOKAI_KBN = FKDef.genmWRKokaiKbn.Kokai Then
                 Else
                     Continue For
                 End If

@@ -254,7 +254,7 @@ Partial Public Class PublicationSettingsForm
                         btnSearch.Enabled = False
                     End If
 
-                    If m_WRKeiyakuInfo.KEIYAKU_SIYO_KBN = ZEN02_ConstantsDefine.KEIYAKU_SIYO_KBN.Riyou_mikano Then
+                    If m_WRKeiyakuInfo.KEIYAKU_SIYO_KBN = FKDef.genmWRRiyoKbn.Teisi Then
                         ' Setting ERR_MSG does not stop the method. The message is shown in
                         ' Finally after the buttons are disabled.
                         ERR_MSG = "現在当メニューはご利用いただけません"

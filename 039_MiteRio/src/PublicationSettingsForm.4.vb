@@ -44,7 +44,7 @@ Partial Public Class PublicationSettingsForm
                     .Cells(0, 17, .RowCount - 1, 17).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center
 
                     For i As Integer = 0 To m_WRRenkeiData.Count - 1
-                        If m_WRRenkeiData(i).KOKAI_KBN = DisclosureKbn.Kokai Then
+                        If m_WRRenkeiData(i).KOKAI_KBN = genmWRKokaiKbn.Kokai Then
                             ' Hidden column 2 keeps the loaded public flag as text, while column 3
                             ' is the editable checkbox read back on save.
                             .Cells(i, 2).Text = 1
@@ -177,9 +177,9 @@ Partial Public Class PublicationSettingsForm
                     ' are not sent and not logged.
                     If WRData.KousinSiji <> 0 Then
                         If CBool(.Cells(i, 3).Value) = True Then
-                            WRData.KOKAI_KBN = DisclosureKbn.Kokai
+                            WRData.KOKAI_KBN = genmWRKokaiKbn.Kokai
                         Else
-                            WRData.KOKAI_KBN = DisclosureKbn.Hikokai
+                            WRData.KOKAI_KBN = genmWRKokaiKbn.Hikokai
                         End If
                         WRData.STATUS = CInt(.Cells(i, 4).Value)
                         WRData.T_KBN = .Cells(i, 6).Text    '発行or受領
@@ -210,7 +210,7 @@ Partial Public Class PublicationSettingsForm
                         End If
 
                         'メール送信対象
-                        If WRData.KOKAI_KBN = DisclosureKbn.Kokai _
+                        If WRData.KOKAI_KBN = genmWRKokaiKbn.Kokai _
                             AndAlso WRData.STATUS = genmWRStatus.Yuko _
                             AndAlso WRData.T_KBN = "tk" _
                             AndAlso WRData.DL_YMD = "" _

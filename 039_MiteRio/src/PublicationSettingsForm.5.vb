@@ -38,11 +38,11 @@ Partial Public Class PublicationSettingsForm
             With m_Joken
 
                 If radKokaiKbn_All.Checked = True Then
-                    .KokaiKbn = FKDef.DisclosureKbn.All
+                    .KokaiKbn = FKDef.genmWRKokaiKbn.All
                 ElseIf KokaiKbnPublicRadio.Checked = True Then
-                    .KokaiKbn = FKDef.DisclosureKbn.Kokai
+                    .KokaiKbn = FKDef.genmWRKokaiKbn.Kokai
                 ElseIf KokaiKbnPrivateRadio.Checked = True Then
-                    .KokaiKbn = FKDef.DisclosureKbn.Hikokai
+                    .KokaiKbn = FKDef.genmWRKokaiKbn.Hikokai
                 End If
 
                 '状態 全て

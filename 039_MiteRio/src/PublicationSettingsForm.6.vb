@@ -44,7 +44,7 @@ Partial Public Class PublicationSettingsForm
         Dim WW_ErrFileText As String = ""
         Dim WW_ErrInfoAll As String = ""
 
-        Dim WW_KokaiKbn As FKDef.DisclosureKbn              '公開区分
+        Dim WW_KokaiKbn As FKDef.genmWRKokaiKbn              '公開区分
 
         Try
 
@@ -117,7 +117,7 @@ Partial Public Class PublicationSettingsForm
                 If WW_Row.KousinSiji <> MstDef.defKousin.Del Then
                     '　廃止以外
 
-                    If WW_Row.KOKAI_KBN = FKDef.DisclosureKbn.Kokai Then
+                    If WW_Row.KOKAI_KBN = FKDef.genmWRKokaiKbn.Kokai Then
                         '　廃止以外の公開であれば、帳簿一覧テーブルのステータスを更新する
                         If UpdateWRChobo_Kokai(WW_Row.CHOBO_ID, FK01.gstrInpMan, PO_ErrMsg) <> 0 Then
                             Exit Try
@@ -134,7 +134,7 @@ Partial Public Class PublicationSettingsForm
                     End If
                     ' A published entry keeps its record and is set to invalid. An unpublished one
                     ' loses both its record and its stored file.
-                    If WW_KokaiKbn = FKDef.DisclosureKbn.Kokai Then
+                    If WW_KokaiKbn = FKDef.genmWRKokaiKbn.Kokai Then
                         '　公開済であれば、帳簿一覧のステータスを「削除(無効）」で更新
                         If UpdateWRChobo_StatusMukou(WW_Row.CHOBO_ID, FK01.gstrInpMan, PO_ErrMsg) <> 0 Then
                             Exit Try

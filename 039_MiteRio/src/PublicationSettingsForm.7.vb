@@ -394,11 +394,11 @@ Partial Public Class PublicationSettingsForm
             ' The codes 0, 1 and 2 match those written by WriteIni; any other value, including
             ' an empty one, reads as Hikokai.
             If wkString = "1" Then
-                m_Joken.KokaiKbn = DisclosureKbn.Kokai
+                m_Joken.KokaiKbn = genmWRKokaiKbn.Kokai
             ElseIf wkString = "2" Then
-                m_Joken.KokaiKbn = DisclosureKbn.All
+                m_Joken.KokaiKbn = genmWRKokaiKbn.All
             Else
-                m_Joken.KokaiKbn = DisclosureKbn.Hikokai
+                m_Joken.KokaiKbn = genmWRKokaiKbn.Hikokai
             End If
 
             wkString = ""
@@ -484,11 +484,11 @@ Partial Public Class PublicationSettingsForm
 
         Try
 
-            If m_Joken.KokaiKbn = DisclosureKbn.Hikokai Then
+            If m_Joken.KokaiKbn = genmWRKokaiKbn.Hikokai Then
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "KokaiKbn", "0")
-            ElseIf m_Joken.KokaiKbn = DisclosureKbn.Kokai Then
+            ElseIf m_Joken.KokaiKbn = genmWRKokaiKbn.Kokai Then
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "KokaiKbn", "1")
-            ElseIf m_Joken.KokaiKbn = DisclosureKbn.All Then
+            ElseIf m_Joken.KokaiKbn = genmWRKokaiKbn.All Then
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "KokaiKbn", "2")
             Else
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "KokaiKbn", "")

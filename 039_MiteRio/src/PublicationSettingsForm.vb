@@ -119,7 +119,7 @@ Partial Public Class PublicationSettingsForm
                 .orgMinValue = -99999999999D
                 .SetDisplayFields(0, ",")               '３桁毎に","表示
                 .AllowDeleteToNull = True               '数値やMax/Min値がスペースはNullとする
-                .SetInputFields(ColorNumControl.enmInputMode.Number, 0, "")   '入力方法を数字のみに設定"0"
+                .SetInputFields(11, 0, "")   '整数11桁（orgMaxValue 99999999999）
             End With
 
             With txtKinTo
@@ -127,7 +127,7 @@ Partial Public Class PublicationSettingsForm
                 .orgMinValue = -99999999999D
                 .SetDisplayFields(0, ",")               '３桁毎に","表示
                 .AllowDeleteToNull = True               '数値やMax/Min値がスペースはNullとする
-                .SetInputFields(ColorNumControl.enmInputMode.Number, 0, "")   '入力方法を数字のみに設定"0"
+                .SetInputFields(11, 0, "")   '整数11桁（orgMaxValue 99999999999）
             End With
 
             '条件表示デフォルト設定
@@ -136,9 +136,9 @@ Partial Public Class PublicationSettingsForm
                 Select Case .KokaiKbn
                     ' Any value other than Kokai or All selects the private radio, so an unknown
                     ' saved value falls back to private.
-                    Case DisclosureKbn.Kokai
+                    Case genmWRKokaiKbn.Kokai
                         KokaiKbnPublicRadio.Checked = True
-                    Case DisclosureKbn.All
+                    Case genmWRKokaiKbn.All
                         radKokaiKbn_All.Checked = True
                     Case Else
                         KokaiKbnPrivateRadio.Checked = True
@@ -375,9 +375,9 @@ Partial Public Class PublicationSettingsForm
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.F1       ''F1キー　検索
                 '契約の使用区分が未利用以外で、なおかつ初期画面の場合
-                If MDL_FK30_WebReport.m_WRKeiyakuInfo.KEIYAKU_SIYO_KBN <> enmKEIYAKU_SIYO_KBN.MiRiyou _
+                If MDL_FK30_WebReport.m_WRKeiyakuInfo.KEIYAKU_SIYO_KBN <> FKDef.genmWRRiyoKbn.Teisi _
                     AndAlso
-                    m_curTaisyo = enmTaisyo.SyokiGamen Then
+                    m_curTaisyo = enmTaisyo.Itiran Then
                     e.Handled = True
                     ' The click handler is called with Nothing for both arguments, so it must not
                     ' rely on sender or e.

@@ -144,13 +144,13 @@ Partial Public Class FRM_FK03_JYU
             Call Me.InitJoken()
 
             '「ログデータ内の伝票を検索」チェック項目制御
-            If m_InitialCond.Default_LogData = FK03Jyu.gEnmFK03JyuBoo.使用しない Then
+            If m_InitialCond.Default_LogData = FK03Jyu.genmFK03JyuInitialCond_LogData.OutOfUse Then
                 Me.lblLogData_Title.Visible = False
                 Me.pnlLogData.Enabled = False
                 Me.pnlLogData.Visible = False
 
                 'ログデータ列　非表示
-                Me.spd1_Main.Columns(FK03Jyu.colIdx_FK03Jyu.ログファイル).Visible = False
+                Me.spd1_Main.Columns(FK03Jyu.colIdx_FK03Jyu.LOG_FL).Visible = False
 
             Else
                 Me.lblLogData_Title.Visible = True
@@ -158,7 +158,7 @@ Partial Public Class FRM_FK03_JYU
                 Me.pnlLogData.Visible = True
 
                 'ログデータ列　表示
-                Me.spd1_Main.Columns(FK03Jyu.colIdx_FK03Jyu.ログファイル).Visible = True
+                Me.spd1_Main.Columns(FK03Jyu.colIdx_FK03Jyu.LOG_FL).Visible = True
 
             End If
 

@@ -475,7 +475,7 @@ Partial Public Class WarehouseMasterForm
       excel.Save()
       ' The workbook opens in its associated application. intRtn becomes 0 only after this call,
       ' so a failure here returns non-zero even though the file was saved.
-      System.Diagnostics.Process.Start(PI_FileNm)
+      COM08_OpenFile(PI_FileNm)
 
       ds.Dispose()
       ds = Nothing

@@ -34,10 +34,10 @@ Partial Public Class PaymentHistoryForm
                 .ColCnt_Dsp = 0     '基本0にしておいて、列の定義時にインクリメントする
                 .ColCnt_All = 0     '基本0にしておいて、列の定義時にインクリメントする
                 '項目定義数
-                .FldCnt_Dsp = FieldId.SHIHARAI_TAISYOU + 1
-                ' Fld is indexed by FieldId value, so every value from 0 to HYOUJUN_BANGOU_FL gets
+                .FldCnt_Dsp = FieldId.CHECK_MK + 1
+                ' Fld is indexed by FieldId value, so every value from 0 to Dummy gets
                 ' a slot, including any the loops below never fill.
-                .FldCnt_All = FieldId.HYOUJUN_BANGOU_FL + 1
+                .FldCnt_All = FieldId.Dummy + 1
                 '項目情報配列のサイズ設定
                 .Fld = New gtypSpdFldInfo(.FldCnt_All - 1) {}
                 'デフォルトのブランクセル設定
@@ -48,9 +48,9 @@ Partial Public Class PaymentHistoryForm
             '----- スプレッドシート列情報設定 --------------------------------------------------
             '画面表示する項目の定義
             Dim loopFld As Integer
-            ' Display fields must be exactly FieldId 0 through SHIHARAI_TAISYOU, each with a Case
+            ' Display fields must be exactly FieldId 0 through CHECK_MK, each with a Case
             ' below; an unhandled value in that range stops setup through Case Else.
-            For loopFld = 0 To FieldId.SHIHARAI_TAISYOU - 1 + 1
+            For loopFld = 0 To FieldId.CHECK_MK - 1 + 1
                 With m_SpdInfo.Fld(loopFld)
                     .Initialize()
                     .Nm = CType(loopFld, FieldId).ToString()
@@ -59,65 +59,65 @@ Partial Public Class PaymentHistoryForm
                     .CanEditAsNewRow = False
 
                     Select Case loopFld
-                        Case FieldId.DEN_ID
+                        Case FieldId.DENKU_RM
                             .Retu = 0
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case FieldId.DEN_ID2
+                        Case FieldId.KAZEI_RM
                             .Retu = 0
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case FieldId.TOR_CD
+                        Case FieldId.KOZA_NM
                             .Retu = 1
                             .Dan = 0
-                            ' TOR_CD covers columns 1 to 3 in row 0, which is why NYUURYOKUBI and
-                            ' SHIHARAIBI sit only in row 1 of columns 2 and 3.
+                            ' KOZA_NM covers columns 1 to 3 in row 0, which is why FUR_YMD and
+                            ' TEG_YMD sit only in row 1 of columns 2 and 3.
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case FieldId.TOR_CD2
+                        Case FieldId.TEG_NO
                             .Retu = 1
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case FieldId.NYUURYOKUBI
+                        Case FieldId.FUR_YMD
                             .Retu = 2
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
-                        Case FieldId.SHIHARAIBI
+                        Case FieldId.TEG_YMD
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
-                        Case FieldId.SIHARAI_CD
+                        Case FieldId.KOZA_SYU_NM
                             .Retu = 4
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case FieldId.SIHARAI_CD2
+                        Case FieldId.KIN
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case FieldId.SIHARAI
+                        Case FieldId.MIHA_KIN
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
-                        Case FieldId.KMK_CD
+                        Case FieldId.BIKOU
                             .Retu = 6
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case FieldId.KMK_CD2
+                        Case FieldId.TOKSK_RM
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case FieldId.SHIHARAI_TAISYOU
+                        Case FieldId.CHECK_MK
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
@@ -140,9 +140,9 @@ Partial Public Class PaymentHistoryForm
             '        非表示行の列数を取得
             Dim Retu As Integer = m_SpdInfo.ColCnt_Dsp  '画面表示の最終列の次の列から非表示項目を設定する
             Dim Dan As Integer = -1                     '0から始められるよう、-1にしておく
-            ' The range runs from HYOUJUN_BANGOU_FL to itself, so exactly one hidden field is laid
+            ' The range runs from Dummy to itself, so exactly one hidden field is laid
             ' out.
-            For loopFld = FieldId.HYOUJUN_BANGOU_FL To FieldId.HYOUJUN_BANGOU_FL - 1 + 1
+            For loopFld = FieldId.Dummy To FieldId.Dummy - 1 + 1
                 '段、列の設定
                 Dan += 1
                 ' Hidden fields fill two rows per column. If ColCnt_Dsp is 8, they land at (8,0),
@@ -161,7 +161,7 @@ Partial Public Class PaymentHistoryForm
                     .IsSkip = True      'スキップ設定
                     .CanEditAsNewRow = False
 
-                    If loopFld = FieldId.HYOUJUN_BANGOU_FL Then
+                    If loopFld = FieldId.Dummy Then
                         .CellStyleNm = C_STYLENAME_INTEGER
                         .ValueAsNewRow = 0
                     Else
@@ -414,7 +414,7 @@ Exit_Function:
                 ' Every display column is marked once Retu + ColSpan stays within ColCnt_Dsp,
                 ' which SetSpdInfo guarantees. With the current layout, columns 0 to 7 are all
                 ' covered, so the pass below hides nothing unless a gap is added.
-                For WW_FldIdx = 0 To FieldId.SHIHARAI_TAISYOU Step 1
+                For WW_FldIdx = 0 To FieldId.CHECK_MK Step 1
                     With m_SpdInfo.Fld(WW_FldIdx)
                         If .IsDisp = True Then
                             'ColSpan分も設定

@@ -310,7 +310,7 @@ Partial Public Class PaymentHistoryForm
     ''' or -255 when FK05.ShowSansyo returns non-zero, in which case no message is shown. Exceptions
     ''' are reported here in a message box rather than passed back to the caller.
     ''' </summary>
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of FK03Sha.gtypFK03Sha),
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of PaymentSlipSearch.PaymentSlipRow),
                                         ByRef PO_SelIdx As Integer) As Integer
         Dim iRet As Integer = -255
         Dim strErrMsg As String = ""
@@ -388,8 +388,8 @@ Partial Public Class PaymentHistoryForm
                 Else
                     tDataWk.Fld_1 = "□"
                 End If
-                tDataWk.Fld_2 = PI_DataLst.Item(i).DEN_NO
-                tDataWk.Fld_3 = PI_DataLst.Item(i).DEN_YMD
+                tDataWk.Fld_2 = PI_DataLst.Item(i).SlipNo
+                tDataWk.Fld_3 = PI_DataLst.Item(i).SlipDate
                 ' Only an 8-character DEN_YMD is reformatted with slashes. Any other length is
                 ' shown as stored.
                 If tDataWk.Fld_3.Length = 8 Then

@@ -118,7 +118,7 @@ Partial Public Class FRM_C03_001
 
             ' Exit Sub inside Try still runs the Finally block, so an error text that
             ' ReSetSpdFromList puts in WstrMsg is still shown there.
-            If ReSetSpdFromList(m_SaiOld.Ko, WstrMsg) <> SUB_SUCCEED Then Exit Sub
+            If ReSetSpdFromList(m_SaiOld.Ko, WstrMsg) <> RTN_OK Then Exit Sub
 
             ' Cell states for all lines are set from the chosen method after the refill.
             SpdSetCellState_AllLine(CType(cboSaibanhou.SelectedItem.Tag, FKDEf.genmSaibanHou))
@@ -324,13 +324,13 @@ Partial Public Class FRM_C03_001
     Private Function SpdMakeNamedStyle(ByRef PO_ErrMsg As String) As Integer
 
         Dim RtnCode As Integer
-        RtnCode = FK_FUNCTION_ERR
+        RtnCode = RTN_ERR
 
         Try
             PO_ErrMsg = ""
 
             ' Each AddNamedStyle helper returns True on failure. Exit Try then keeps RtnCode at
-            ' FK_FUNCTION_ERR and the message the helper set.
+            ' RTN_ERR and the message the helper set.
             If SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg, False, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) Then Exit Try                                 'チェックボックス
 
             If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center) Then Exit Try                               'テキスト
@@ -345,14 +345,14 @@ Partial Public Class FRM_C03_001
             ' does not fit.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, CDbl("-999999999"), CDbl("999999999"), False, PO_ErrMsg, True, True, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) Then Exit Try          '整数用
 
-            RtnCode = SUB_SUCCEED
+            RtnCode = RTN_OK
         Catch ex As System.Exception
             With New StackTrace(0, False)
                 PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & .GetFrame(0).GetMethod.Name
             End With
         End Try
 
-        ' SUB_SUCCEED is returned only when every style was added.
+        ' RTN_OK is returned only when every style was added.
         SpdMakeNamedStyle = RtnCode
     End Function
 
@@ -363,7 +363,7 @@ Partial Public Class FRM_C03_001
     ''' <returns>終了コード</returns>
     Private Function SetSpdInfo(ByRef PO_ErrMsg As String) As Integer
         Dim RtnCode As Integer
-        RtnCode = FK_FUNCTION_ERR
+        RtnCode = RTN_ERR
 
         Try
             PO_ErrMsg = ""
@@ -484,7 +484,7 @@ Partial Public Class FRM_C03_001
                             Case Else             ' ここは絶対通らないルートのハズです
                                 PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
                                             "fldId列挙体の定義内容とSetSpdFldInfo関数の内部ロジックとの間で不整合が生じています。"
-                                ' Exit Try leaves RtnCode at FK_FUNCTION_ERR, with this message in
+                                ' Exit Try leaves RtnCode at RTN_ERR, with this message in
                                 ' PO_ErrMsg.
                                 Exit Try
                         End Select
@@ -547,7 +547,7 @@ Partial Public Class FRM_C03_001
 
             End With
             'スプレッド項目情報 End
-            RtnCode = SUB_SUCCEED
+            RtnCode = RTN_OK
         Catch ex As System.Exception
             With New StackTrace(0, False)
                 PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & .GetFrame(0).GetMethod.Name
@@ -564,7 +564,7 @@ Partial Public Class FRM_C03_001
     ''' <returns>終了コード</returns>
     Private Function SetStaticCombo(ByRef PO_ErrMsg As String) As Integer
         Dim RtnCode As Integer
-        RtnCode = FK_FUNCTION_ERR
+        RtnCode = RTN_ERR
 
         Try
             PO_ErrMsg = ""
@@ -619,7 +619,7 @@ Partial Public Class FRM_C03_001
                 .Items(.Items.Count - 1).Tag = FKDef.genmSaibanHou.EikyuRenban
             End With
 
-            RtnCode = SUB_SUCCEED
+            RtnCode = RTN_OK
         Catch ex As System.Exception
             With New StackTrace(0, False)
                 PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & .GetFrame(0).GetMethod.Name
@@ -638,7 +638,7 @@ Partial Public Class FRM_C03_001
     Private Function SpdInitialize(ByRef PO_ErrMsg As String) As Integer
         ' ■スプレッド共通■
         Dim RtnCode As Integer
-        RtnCode = FK_FUNCTION_ERR
+        RtnCode = RTN_ERR
 
         Try
             ' ColumnCount and the hidden column range below are taken from m_SpdInfo, so
@@ -702,7 +702,7 @@ Partial Public Class FRM_C03_001
 
             End With
 
-            RtnCode = SUB_SUCCEED
+            RtnCode = RTN_OK
         Catch ex As System.Exception
             With New StackTrace(0, False)
                 PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & .GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & .GetFrame(0).GetMethod.Name

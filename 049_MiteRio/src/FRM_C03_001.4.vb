@@ -86,10 +86,10 @@ Partial Public Class FRM_C03_001
                     End With
 
                     ' This needs an item selected in cboSaibanhou; its Tag is the numbering
-                    ' method. The body grid stays visible only for Kijun and Ohba.
+                    ' method. The body grid stays visible only for Tuki and Nen.
                     Dim LW_SaibanHou As FKDef.genmSaibanHou = CInt(cboSaibanhou.SelectedItem.Tag)
                     Select Case (LW_SaibanHou)
-                        Case FKDef.genmSaibanHou.Kijun, FKDef.genmSaibanHou.Ohba
+                        Case FKDef.genmSaibanHou.Tuki, FKDef.genmSaibanHou.Nen
                         Case Else
                             grpBd.Visible = False
                     End Select
@@ -286,7 +286,7 @@ Partial Public Class FRM_C03_001
 
             Dim LW_FldInfo As gtypSpdFldInfo
             Dim LW_Dan As Integer
-            GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, LW_Dan)
+            GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, LW_Dan, 0)
             LW_FldInfo = m_SpdInfo.Fld(LW_Dan)
 
             Select Case True

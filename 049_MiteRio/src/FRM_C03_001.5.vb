@@ -336,7 +336,7 @@ EndEdit:
             Dim i As Integer, idx As Integer
             With m_SpdInfo
                 For i = 0 To PI_Bd.Count - 1
-                    SpdComm2.AddNewRow(m_SpdInfo, spd1_Main, spd1_Main.RowCount)
+                    SpdComm2.AddNewRow(m_SpdInfo, spd1_Main, spd1_Main.RowCount, SpdComm2.cellBorderType.Meisai_Top)
                     ' Each record takes DanSuu sheet rows, and a field sits at the record's base
                     ' row plus its Dan offset. For example, with DanSuu 2 and Dan 1, record 3 puts
                     ' that field on sheet row 7.
@@ -437,7 +437,7 @@ EndEdit:
                 End With
 
                 ' The editor is placed on that cell without entering edit mode or taking focus.
-                ShowEditor(m_curRow, m_curCol, bEnter:=False, bGotFocus:=False)
+                ShowEditor(m_curRow, m_curCol, PI_EditorFocus:=False, PI_AutoSansyo:=False)
             End If
 
             SetSpdFromList = 0

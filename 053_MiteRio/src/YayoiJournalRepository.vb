@@ -282,8 +282,8 @@ Public Class YayoiJournalRepository
         ' those types as rows it can create.
         strSQL += "   YSM.TENKI_KBN = " & PI_TenkiKbn & ") "
         strSQL += "WHERE "
-        strSQL += " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFL.SiyouSiwake) & " AND "
-        strSQL += " DK.SIYO_KBN = " & CInt(FKDef.genmSiyoKbn.Siyou) & " AND "
+        strSQL += " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND "
+        strSQL += " DK.SIYO_KBN = " & CInt(FKDef.genmSiyoKbn.SiyoOn) & " AND "
 
 
         ' An empty second category selects one category with an equality test; otherwise both

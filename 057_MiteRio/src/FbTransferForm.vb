@@ -189,8 +189,8 @@ Public Class FbTransferForm
                 If strDir <> "" Then
                     Dim strWk As String = ""
                     strWk = strDir
-                    If Right(strWk, 1) = "\" Then
-                        strWk = Trim(Left(strWk, strWk.Length - 1))
+                    If Strings.Right(strWk, 1) = "\" Then
+                        strWk = Trim(Strings.Left(strWk, strWk.Length - 1))
                     Else
                     End If
                     ' The folder is tested after removing one trailing backslash. When it does not

@@ -2,6 +2,8 @@ Module MDL_F51_Main
     '*** 定数定義 ***
     Public Const C_MSGBOX_TITLE As String = "FBデータ作成"
     Public Const ProgramId As String = "F51"
+    Public Const C_ERROR_SUCCESS As Integer = 0      '処理結果：正常
+    Public Const C_INI_COM_SUCCESS As Integer = 0    'Com05_IniGet：正常
 
     '*** 変数定義 ***
     Private m_mutex As System.Threading.Mutex

@@ -59,7 +59,7 @@ Partial Public Class DepositEntryForm
                     ' The returned list is thrown away; only the code matters. 0 means the number
                     ' exists, Inv means it is free, and anything else is a read error whose text
                     ' comes back in PO_ErrMsg.
-                    Dim rtn As Integer = _depositData.GetDenpyoLst(New List(Of DepositData.DepositHeader), PO_ErrMsg, True)
+                    Dim rtn As Integer = _depositData.GetDenpyoLst(New List(Of ReceiptDataAccess.ReceiptHeader), PO_ErrMsg, True)
                     Select Case rtn
                         Case 0  '該当データあり
                             ' An existing number is a warning, not an error. The default button is
@@ -589,7 +589,7 @@ Ret:
         Dim RtnValue As Integer = -255
 
         Dim rtn As Integer
-        Dim udtSha As PaymentManager.PaymentHeader = Nothing
+        Dim udtSha As CLS_D81_Sha.gtypShaHd = Nothing
 
         Try
             PO_ErrMsg = ""          'エラーメッセージをクリア

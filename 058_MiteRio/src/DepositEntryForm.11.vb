@@ -81,9 +81,9 @@ Partial Public Class DepositEntryForm
     '
     '備考：
     '******************************************************************************
-    Private Function MakeNykData_From_ShaData(ByRef PI_ShaData As PaymentManager.PaymentHeader, ByRef PO_NykData As DepositData.DepositHeader, ByRef PO_ErrMsg As String, Optional PI_TokskCd As String = "") As Integer
+    Private Function MakeNykData_From_ShaData(ByRef PI_ShaData As CLS_D81_Sha.gtypShaHd, ByRef PO_NykData As ReceiptDataAccess.ReceiptHeader, ByRef PO_ErrMsg As String, Optional PI_TokskCd As String = "") As Integer
         Dim iRet As Integer = -255
-        Dim typBd As New DepositData.DepositLine
+        Dim typBd As New ReceiptDataAccess.ReceiptDetail
         Dim iBdCnt As Integer = 0
 
         Try
@@ -267,7 +267,7 @@ Partial Public Class DepositEntryForm
     ''' <remarks></remarks>
     Private Function ClearMeiSeqInBdList_ForCopyAdd(ByVal PI_TokskChanging As Boolean, ByRef PO_ErrMsg As String) As Integer
         Dim iRet As Integer = -255
-        Dim wkBd As New DepositData.DepositLine
+        Dim wkBd As New ReceiptDataAccess.ReceiptDetail
 
         Try
             PO_ErrMsg = ""
@@ -548,7 +548,7 @@ Partial Public Class DepositEntryForm
 
     '備考：
     '******************************************************************************
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of DepositData.DepositHeader), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of ReceiptDataAccess.ReceiptHeader), ByRef PO_SelIdx As Integer) As Integer
         Dim iRet As Integer = -255
         Dim strErrMsg As String = ""
 
@@ -619,7 +619,7 @@ Partial Public Class DepositEntryForm
             With SansyoLst
                 .Clear()
                 For idx As Integer = 0 To PI_DataLst.Count - 1
-                    Dim NyknHd As DepositData.DepositHeader = PI_DataLst.Item(idx)
+                    Dim NyknHd As ReceiptDataAccess.ReceiptHeader = PI_DataLst.Item(idx)
 
                     sansyoRec.Initialize()
                     sansyoRec.Fld_0 = CStr(NyknHd.DATA_NO)

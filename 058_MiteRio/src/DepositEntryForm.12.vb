@@ -16,7 +16,7 @@ Partial Public Class DepositEntryForm
 
 
     '↓新規登録モードの場合のリスト
-    Private Function SetBdLstForAddMode(ByRef PO_Bd As List(Of DepositData.DepositLine), _
+    Private Function SetBdLstForAddMode(ByRef PO_Bd As List(Of ReceiptDataAccess.ReceiptDetail), _
                                         ByRef PO_ErrMsg As String) As Integer
 
         ' Returns 0 on success and stays -255 when an exception is caught. PO_ErrMsg then holds
@@ -28,7 +28,7 @@ Partial Public Class DepositEntryForm
         Dim nLineNo As Integer = 0
         ' One instance is reused for every line. Initialize runs at the start of each iteration so
         ' fields set for an earlier deposit type are not carried into the next one.
-        Dim stBd As DepositData.DepositLine = New DepositData.DepositLine()
+        Dim stBd As ReceiptDataAccess.ReceiptDetail = New ReceiptDataAccess.ReceiptDetail()
 
         Try
 
@@ -149,11 +149,11 @@ Partial Public Class DepositEntryForm
     End Function
 
     '↓新規登録モードの場合のリスト（前受振替電区の場合）
-    Private Function SetBdLstForAddMode_MaeFuri(ByRef PO_Bd As List(Of DepositData.DepositLine), _
+    Private Function SetBdLstForAddMode_MaeFuri(ByRef PO_Bd As List(Of ReceiptDataAccess.ReceiptDetail), _
                                                 ByRef PO_ErrMsg As String) As Integer
         Dim nRet As Integer = -255
 
-        Dim stMeisai As DepositData.DepositLine = New DepositData.DepositLine()
+        Dim stMeisai As ReceiptDataAccess.ReceiptDetail = New ReceiptDataAccess.ReceiptDetail()
 
         Try
 
@@ -184,7 +184,7 @@ Partial Public Class DepositEntryForm
     End Function
 
     '↓リスト内容をスプレッドに
-    Private Function SetSpdFromList(ByVal PI_Bd As List(Of DepositData.DepositLine), _
+    Private Function SetSpdFromList(ByVal PI_Bd As List(Of ReceiptDataAccess.ReceiptDetail), _
                                     ByRef PO_ErrMsg As String, _
                                     Optional ByVal PI_IsDoujiSousai As Boolean = False) As Integer
 

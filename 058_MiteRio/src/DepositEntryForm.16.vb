@@ -254,7 +254,7 @@ Partial Public Class DepositEntryForm
 
             ' The original header is used as the delete key. It is marked Del before any prompt
             ' runs.
-            m_NykOld.KousinSiji = DepositData.enmKouSiji.Del        'Keyであり更新指示
+            m_NykOld.KousinSiji = ReceiptDataAccess.EditKind.Del        'Keyであり更新指示
 
             '同時支払相殺を含むかチェック
             For L As Integer = 0 To m_NykOld.Bd.Count - 1
@@ -458,7 +458,7 @@ Partial Public Class DepositEntryForm
                         .TENSO_FL = genmTensoFl.Mi
                         .SEIQ_FL = genmSeiqFl.Mi
                         .CNTER_Tok = m_Toksk.CNTER
-                        .KousinSiji = DepositData.enmKouSiji.Add
+                        .KousinSiji = ReceiptDataAccess.EditKind.Add
 
                     ' Editing keeps the stored keys and transfer parent. A mode other than these
                     ' three leaves DATA_NO, DEN_NO, TENSO_FL, SEIQ_FL and KousinSiji unchanged.
@@ -478,7 +478,7 @@ Partial Public Class DepositEntryForm
 
                         ' Both adding and editing reset the billing state to not billed.
                         .SEIQ_FL = genmSeiqFl.Mi
-                        .KousinSiji = DepositData.enmKouSiji.Upd
+                        .KousinSiji = ReceiptDataAccess.EditKind.Update
 
                 End Select
 
@@ -568,7 +568,7 @@ Partial Public Class DepositEntryForm
 
         Dim nSeq As Integer
         Dim nListNo As Integer
-        Dim rec As New DepositData.DepositLine
+        Dim rec As New ReceiptDataAccess.ReceiptDetail
 
         Try
             PO_ErrMsg = ""
@@ -660,15 +660,15 @@ Partial Public Class DepositEntryForm
                     ' stored. Existing lines become Del or Upd according to the tick.
                     If nSeq = 0 Then
                         If rec.DelChk = True Then
-                            rec.KousinSiji = DepositData.enmKouSiji.Skip
+                            rec.KousinSiji = ReceiptDataAccess.EditKind.Skip
                         Else
-                            rec.KousinSiji = DepositData.enmKouSiji.Add
+                            rec.KousinSiji = ReceiptDataAccess.EditKind.Add
                         End If
                     Else
                         If rec.DelChk = True Then
-                            rec.KousinSiji = DepositData.enmKouSiji.Del
+                            rec.KousinSiji = ReceiptDataAccess.EditKind.Del
                         Else
-                            rec.KousinSiji = DepositData.enmKouSiji.Upd
+                            rec.KousinSiji = ReceiptDataAccess.EditKind.Update
                         End If
                     End If
 

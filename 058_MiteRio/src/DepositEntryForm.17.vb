@@ -26,7 +26,7 @@ Partial Public Class DepositEntryForm
         Dim RtnCd As Integer = -255
 
         Dim RtnCd2 As Integer
-        Dim NykList As New List(Of DepositData.DepositHeader)
+        Dim NykList As New List(Of ReceiptDataAccess.ReceiptHeader)
 
         Dim i As Integer
         Dim DanTop As Integer
@@ -411,7 +411,7 @@ Partial Public Class DepositEntryForm
         Dim RtnCd As Integer = -255
         Dim WK_SEQ As Integer
         Dim j As Integer
-        Dim dBd As New DepositData.DepositLine
+        Dim dBd As New ReceiptDataAccess.ReceiptDetail
 
         Try
             PO_ErrMsg = ""

@@ -18,9 +18,6 @@ Partial Public Class DepositEntryForm
 #Region "コントロール"
 #End Region
 
-#Region "SleepメソッドのDLL参照宣言"
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
-#End Region
 
 #Region "マスタ登録・残高一覧表起動処理（再実行可能）"
     ''' <summary>

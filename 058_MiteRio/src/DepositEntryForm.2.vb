@@ -23,7 +23,7 @@ Partial Public Class DepositEntryForm
         End Select
     End Sub
 
-    Private Sub NrmCtl_GotFocus(sender As Object, e As EventArgs) Handles txtDenNo.GotFocus, txtTokskCd.GotFocus, txtTanCd.GotFocus, txtTekiCd.GotFocus, txtTekiNm1.GotFocus, txtTekiNm2.GotFocus, txtSimeYmd.GotFocus, txtDenYmd.GotFocus, btnYoteiItiran.GotFocus, btnUriDenSelect.GotFocus, txtRate.GotFocus, pnlNyuDenSyuFl.Enter, btnF5.GotFocus, btnF6.GotFocus, btnF7.GotFocus, btnF8.GotFocus, btnF9.GotFocus, btnF10.GotFocus, btnF11.GotFocus, btnF12.GotFocus, txtGaiTesuryo.GotFocus
+    Private Sub NrmCtl_GotFocus(sender As Object, e As EventArgs) Handles txtDenNo.GotFocus, txtTokskCd.GotFocus, txtTanCd.GotFocus, txtTekiCd.GotFocus, txtTekiNm1.GotFocus, txtTekiNm2.GotFocus, txtSimeYmd.GotFocus, txtDenYmd.GotFocus, btnYoteiItiran.GotFocus, btnUriDenSelect.GotFocus, txtRate.GotFocus, DepositTypePanel.Enter, btnF5.GotFocus, btnF6.GotFocus, btnF7.GotFocus, btnF8.GotFocus, btnF9.GotFocus, btnF10.GotFocus, btnF11.GotFocus, btnF12.GotFocus, txtGaiTesuryo.GotFocus
         Call ShowSetumei(CType(sender, Control).Name, -1, -1)
 
         '日付型コントロールの場合、月の部分を選択する
@@ -72,7 +72,6 @@ Partial Public Class DepositEntryForm
     '　定数                                                      
     '------------------------------------------------------------  
     '無駄定数(C_ColNoとか)はつけないこと！！
-    Public Const C_GAMEN_NAME As String = "請求入力"
 
 #End Region
 
@@ -102,10 +101,6 @@ Partial Public Class DepositEntryForm
     ''' </summary>
     Private m_Yobidasimoto_Handle As Integer = 0
 
-    'ID
-    Private Const C_TOKMST_PGID As String = "FrmM32_001"
-    Private Const C_SHAINP_PGID As String = "FrmD81_001"
-    Private Const C_NYKKSI_PGID As String = "FrmD30_001"
 
 #Region " フォームレベルの構造体定義 "
 
@@ -121,7 +116,7 @@ Partial Public Class DepositEntryForm
 #End Region
 
     Private m_sKnskInitJigyouCd As String = ""
-    Private m_furikaeList As New List(Of DepositData.DepositHeader)
+    Private m_furikaeList As New List(Of ReceiptDataAccess.ReceiptHeader)
 
 #Region "新イベント定義"
 
@@ -185,8 +180,8 @@ Partial Public Class DepositEntryForm
                 .Delete = FK01_Kengen_CanDelete(-1)
             End With
             'モジュールNewDisposeパターン
-            _depositData = New DepositData(gcnnMain)
-            _paymentManager = New PaymentManager(gcnnMain)
+            _depositData = New ReceiptDataAccess(gcnnMain)
+            _paymentManager = New CLS_D81_Sha(gcnnMain)
             m_clsToksk = New CLS_M32_Toksk(gcnnMain)
             m_clsSirsk = New CLS_M42_Sirsk(gcnnMain)
             m_clsKaisyu = New CLS_M23_Kaisyu(gcnnMain)

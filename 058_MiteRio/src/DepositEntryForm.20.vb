@@ -176,12 +176,6 @@ Partial Public Class DepositEntryForm
         Dim SIRSK_RM As String
     End Structure
 
-    Private Structure typKengen
-        Dim Syokai As Boolean
-        Dim Add As Boolean
-        Dim Edit As Boolean
-        Dim Delete As Boolean
-    End Structure
 #End Region
 
 #Region "独自拡張①：前後伝票へ移動"
@@ -199,7 +193,7 @@ Partial Public Class DepositEntryForm
         Dim iRet As Integer
 
 
-        Dim denNoLst As New List(Of DepositData.DepositHeader)
+        Dim denNoLst As New List(Of ReceiptDataAccess.ReceiptHeader)
         Dim sql As New StringBuilder
         Dim ds As DataSet = Nothing
 

@@ -218,7 +218,7 @@ Partial Public Class DepositEntryForm
 
         Dim msg As String = ""
         Dim rtn As Integer
-        Dim lst As New List(Of DepositData.DepositHeader)
+        Dim lst As New List(Of ReceiptDataAccess.ReceiptHeader)
 
         Dim iro As Integer
 
@@ -574,7 +574,7 @@ Partial Public Class DepositEntryForm
         Try
             ' A new list form is created on each click and replaces the previous reference. It is
             ' shown modeless, with this form as owner.
-            m_frmYoteiItiran = New DepositListForm(True, txtTokskCd.Text, False)
+            m_frmYoteiItiran = New CollectionScheduleForm(True, txtTokskCd.Text, False)
             m_frmYoteiItiran.Show(Me)
         Catch ex As Exception
             Dim sTrace As New StackTrace()

@@ -506,7 +506,7 @@ Partial Public Class DepositEntryForm
     ''' 明細フォーカスアウト
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub pnlBd_Spd_Leave(sender As Object, e As EventArgs) Handles pnlBd_Spd.Leave
+    Private Sub pnlBd_Spd_Leave(sender As Object, e As EventArgs) Handles BodySpreadPanel.Leave
         ' Leaving the grid panel commits whatever is still in the editor to its cell.
         CellUpdateFromEditor(Me.ActiveControl)
     End Sub

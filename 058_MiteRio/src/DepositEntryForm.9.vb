@@ -639,7 +639,7 @@ Partial Public Class DepositEntryForm
     ''' Callers always pass m_NykNew. The fee at 736 and the customer fields read m_NykNew and
     ''' m_Toksk directly, so m_Toksk must already be loaded.
     ''' </summary>
-    Private Function SetHd_FromStruct(ByRef PI_HdNew As DepositData.DepositHeader, _
+    Private Function SetHd_FromStruct(ByRef PI_HdNew As ReceiptDataAccess.ReceiptHeader, _
                                       ByRef PO_ErrMsg As String) _
                         As Integer
 

@@ -90,7 +90,7 @@ Partial Public Class DepositEntryForm
     Private m_Target As typTarget    '自動起動の呼出元種別
 
     '一覧から呼び出した場合
-    Private m_frmYoteiItiran As DepositListForm
+    Private m_frmYoteiItiran As CollectionScheduleForm
 
     'マスタの影響
     Private m_nKyokaKbn_TokMst As Integer
@@ -98,15 +98,15 @@ Partial Public Class DepositEntryForm
     Private _nykKsiPermissionKind As Integer
 
     'クラス変数
-    Private _depositData As DepositData
-    Private _paymentManager As PaymentManager
+    Private _depositData As ReceiptDataAccess
+    Private _paymentManager As CLS_D81_Sha
     Private m_clsToksk As CLS_M32_Toksk
     Private m_clsSirsk As CLS_M42_Sirsk
     Private m_clsKaisyu As CLS_M23_Kaisyu
 
     '入金オブジェクト
-    Private m_NykOld As DepositData.DepositHeader
-    Private m_NykNew As DepositData.DepositHeader
+    Private m_NykOld As ReceiptDataAccess.ReceiptHeader
+    Private m_NykNew As ReceiptDataAccess.ReceiptHeader
 
     Private m_Toksk As CLS_M32_Toksk.gtypToksk
 
@@ -114,7 +114,7 @@ Partial Public Class DepositEntryForm
     Private m_SimeYmdChkArgs As gtypSimeYmdChkArgs
 
     '課税項目
-    Private _taxCategories() As MDL_FK14.TaxCategoryRecord
+    Private _taxCategories() As MDL_FK14.gtypFK14Kazei
 
     '採番
     Private m_Saiban As typSaiban
@@ -125,7 +125,7 @@ Partial Public Class DepositEntryForm
     Private m_Denku() As gtypFK07Denku
     Private m_nInitDenkuIdx As Integer
     '口座グリッド更新用
-    Private _bankAccounts() As BankAccountRecord
+    Private _bankAccounts() As CLS_M24_Koza.gtypKoza
     '備考グリッド更新用
     Private m_Bikou() As gtypFK07Bikou
     Private m_MeisaiInput_Koza As gtypKoza_Rec

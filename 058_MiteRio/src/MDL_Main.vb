@@ -21,7 +21,7 @@ Module MDL_Main
     ''' <summary>
     ''' 通貨リスト
     ''' </summary>
-    Public CurrencyList As List(Of MDL_FK25.CurrencyRecord) = New List(Of MDL_FK25.CurrencyRecord)
+    Public CurrencyList As List(Of MDL_FK25.gtypFK25Tuka) = New List(Of MDL_FK25.gtypFK25Tuka)
     Public g_nTukaIdx_Jpy As Integer = -1
 
     Public Structure typUriDen

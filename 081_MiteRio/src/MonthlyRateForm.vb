@@ -12,6 +12,7 @@ Public Class MonthlyRateForm
     ''' </summary>
     Private Const C_LST_FMT_FILENM As String = "\FkHb_ListFmtMst.xlsm"
     Private Const C_WK_TXTFILE_NM As String = "\wk_月別レート登録.txt"
+    Private Const C_TAB_CODE As String = vbTab                    '書式ファイルの区切り（タブ）
     Private Const C_WK_EXP_TXTFILE_NM As String = "\wk_月別レート登録Exp.txt"
     Private Const C_LST_EXP_MACRO_NM As String = "gSubMst_MakeExoprt"
 
@@ -1499,9 +1500,9 @@ Public Class MonthlyRateForm
             ' start.
             Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "XlsPath", stfd.FileName)
 
-            Dim frmExcelOut As FRM_FK09_001 = Nothing
+            Dim frmExcelOut As MasterOutputForm = Nothing
 
-            frmExcelOut = New FRM_FK09_001(MstDef.defMstOutListType.Text, "")
+            frmExcelOut = New MasterOutputForm(MstDef.defMstOutListType.Text, "")
 
             CreateKoumokuList(frmExcelOut.m_List)
 

@@ -112,7 +112,7 @@ Public Module Com08
                 objExcel = Nothing
 
                 ' データを開く
-            System.Diagnostics.Process.Start(PI_DestNm)
+            COM08_OpenFile(PI_DestNm)
 
             ' Success is set only after the result file has been opened, so a failure to open it
             ' returns -255 even though the macro has already run.
@@ -639,7 +639,7 @@ Public Module Com08
             xlBig.Save()
 
             '保存場所を開く
-            System.Diagnostics.Process.Start(FilePath)
+            COM08_OpenFile(FilePath)
 
             ' Result is set only after the saved file opens in its associated program. If opening
             ' fails, -255 is returned even though the file exists.
@@ -668,5 +668,17 @@ Public Module Com08
         End Try
         Return Result
     End Function
+
+    ''' <summary>
+    ''' 保存したファイルを関連付けられたプログラムで開く。Mono の Process.Start はファイルそのものを
+    ''' 実行しようとするので、Unix では xdg-open に渡す。
+    ''' </summary>
+    Public Sub COM08_OpenFile(ByVal PI_FilePath As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", """" & PI_FilePath & """")
+        Else
+            System.Diagnostics.Process.Start(PI_FilePath)
+        End If
+    End Sub
 
 End Module

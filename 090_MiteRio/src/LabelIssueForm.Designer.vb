@@ -209,7 +209,7 @@ Partial Class LabelIssueForm
         Me.txtTokskCd_To.orgNeedKeyDownSansyo = True
         Me.txtTokskCd_To.orgNeedValidCheck = True
         Me.txtTokskCd_To.orgNeedZaikoYou = False
-        Me.txtTokskCd_To.orgSiyoFlg = MiteRio.MasterSearch.UsageFlag.SiyoOn
+        Me.txtTokskCd_To.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoOn
         Me.txtTokskCd_To.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd_To.Size = New System.Drawing.Size(127, 19)
         Me.txtTokskCd_To.TabIndex = 8
@@ -245,7 +245,7 @@ Partial Class LabelIssueForm
         Me.txtTokskCd_Fr.orgNeedKeyDownSansyo = True
         Me.txtTokskCd_Fr.orgNeedValidCheck = True
         Me.txtTokskCd_Fr.orgNeedZaikoYou = False
-        Me.txtTokskCd_Fr.orgSiyoFlg = MiteRio.MasterSearch.UsageFlag.SiyoOn
+        Me.txtTokskCd_Fr.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoOn
         Me.txtTokskCd_Fr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd_Fr.Size = New System.Drawing.Size(127, 19)
         Me.txtTokskCd_Fr.TabIndex = 7
@@ -301,7 +301,7 @@ Partial Class LabelIssueForm
         Me.txtNounyuCd_To.orgNeedKeyDownSansyo = True
         Me.txtNounyuCd_To.orgNeedValidCheck = True
         Me.txtNounyuCd_To.orgNeedZaikoYou = False
-        Me.txtNounyuCd_To.orgSiyoFlg = MiteRio.MasterSearch.UsageFlag.SiyoOn
+        Me.txtNounyuCd_To.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoOn
         Me.txtNounyuCd_To.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNounyuCd_To.Size = New System.Drawing.Size(127, 19)
         Me.txtNounyuCd_To.TabIndex = 4
@@ -364,7 +364,7 @@ Partial Class LabelIssueForm
         Me.txtNounyuCd_Fr.orgNeedKeyDownSansyo = True
         Me.txtNounyuCd_Fr.orgNeedValidCheck = True
         Me.txtNounyuCd_Fr.orgNeedZaikoYou = False
-        Me.txtNounyuCd_Fr.orgSiyoFlg = MiteRio.MasterSearch.UsageFlag.SiyoOn
+        Me.txtNounyuCd_Fr.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoOn
         Me.txtNounyuCd_Fr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNounyuCd_Fr.Size = New System.Drawing.Size(127, 19)
         Me.txtNounyuCd_Fr.TabIndex = 3
@@ -409,7 +409,7 @@ Partial Class LabelIssueForm
         Me.txtSirskCd_T.orgNeedKeyDownSansyo = True
         Me.txtSirskCd_T.orgNeedValidCheck = True
         Me.txtSirskCd_T.orgNeedZaikoYou = False
-        Me.txtSirskCd_T.orgSiyoFlg = MiteRio.MasterSearch.UsageFlag.SiyoOn
+        Me.txtSirskCd_T.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoOn
         Me.txtSirskCd_T.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd_T.Size = New System.Drawing.Size(127, 19)
         Me.txtSirskCd_T.TabIndex = 6
@@ -445,7 +445,7 @@ Partial Class LabelIssueForm
         Me.txtSirskCd_F.orgNeedKeyDownSansyo = True
         Me.txtSirskCd_F.orgNeedValidCheck = True
         Me.txtSirskCd_F.orgNeedZaikoYou = False
-        Me.txtSirskCd_F.orgSiyoFlg = MiteRio.MasterSearch.UsageFlag.SiyoOn
+        Me.txtSirskCd_F.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoOn
         Me.txtSirskCd_F.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd_F.Size = New System.Drawing.Size(127, 19)
         Me.txtSirskCd_F.TabIndex = 5

@@ -1503,7 +1503,7 @@ Public Class LabelIssueForm
         '得意先コード（終了）が空なら必ず同じ値をセットする
         If txtTokskCd_To.Text.Trim.Equals(String.Empty) Then
             txtTokskCd_To.Text = txtTokskCd_Fr.Text
-            Dim retData As Integer = FK02.FK02_Search_Toksk(txtTokskCd_To.Text, False, FK02.UsageFlag.SiyoOn, "", 0, 0)
+            Dim retData As Integer = FK02.FK02_Search_Toksk(txtTokskCd_To.Text, False, FK02.FK02Siyokbn.SiyoOn, "", 0, 0)
             If retData.Equals(ML61_Const.CINT_RET_EXIST) Then
                 Me.lblTokskRm_To.Text = FK02.gusrFK02_Toksk.TOKSK_RM
             Else
@@ -1516,7 +1516,7 @@ Public Class LabelIssueForm
         '仕入先コード（終了）が空なら必ず同じ値をセットする
         If txtSirskCd_T.Text.Trim.Equals(String.Empty) Then
             txtSirskCd_T.Text = txtSirskCd_F.Text
-            Dim retData As Integer = FK02.FK02_Search_Sirsk(txtSirskCd_T.Text, False, FK02.UsageFlag.SiyoOn, "", 0, 0)
+            Dim retData As Integer = FK02.FK02_Search_Sirsk(txtSirskCd_T.Text, False, FK02.FK02Siyokbn.SiyoOn, "", 0, 0)
             If retData.Equals(ML61_Const.CINT_RET_EXIST) Then
                 Me.lblSirskNm_T.Text = FK02.gusrFK02_Sirsk.SIRSK_RM
             Else
@@ -1529,7 +1529,7 @@ Public Class LabelIssueForm
         '納入先コード（終了）が空なら必ず同じ値をセットする
         If txtNounyuCd_To.Text.Trim.Equals(String.Empty) Then
             txtNounyuCd_To.Text = txtNounyuCd_Fr.Text
-            Dim retData As Integer = FK02.FK02_Search_Nounyusaki(txtTokskCd_To.Text, txtNounyuCd_To.Text, False, FK02.UsageFlag.SiyoOn, "")
+            Dim retData As Integer = FK02.FK02_Search_Nounyusaki(txtTokskCd_To.Text, txtNounyuCd_To.Text, False, FK02.FK02Siyokbn.SiyoOn, "")
             If retData.Equals(ML61_Const.CINT_RET_EXIST) Then
                 Me.lblNounyuSakiNm_To.Text = FK02.gusrFK02_Nounyu.NOUNYU_RM
             Else

@@ -1,3 +1,5 @@
+Imports MiteRio.ML61_Const
+
 Module MDL_ML61_Main
 
     Public Const C_MSGBOX_TITLE As String = "ラベル"                 'MsgBoxタイトル

@@ -854,8 +854,8 @@ Exit_Function:
 
                             '部課マスタに登録済みでないかチェック
                             m_clsBk.m_Joken.Initialize()
-                            m_clsBk.m_Joken.Cd1 = .Cells(intRow, m_cdCol).Text
-                            m_clsBk.m_Joken.Cd2 = .Cells(intRow, m_cdCol).Text
+                            m_clsBk.m_Joken.CodeFrom = .Cells(intRow, m_cdCol).Text
+                            m_clsBk.m_Joken.CodeTo = .Cells(intRow, m_cdCol).Text
                             intRtn = m_clsBk.GetBuka(i_itiran, strErrMsg)
                             If intRtn < 0 Then
                                 GoTo Exit_Function

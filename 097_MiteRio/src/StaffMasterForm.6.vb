@@ -17,14 +17,14 @@ Partial Public Class StaffMasterForm
     Private Function ErrCheckItiranYayoiBmn(ByVal PI_RowIdx As Integer, ByRef PI_HjoList As List(Of hjoCheck)) As Integer
         ' Checks the Yayoi department code in column 7 of PI_RowIdx, first against the database
         ' and then against the other rows in PI_HjoList. Returns C_OK when there is no conflict or
-        ' the user accepts it, otherwise C_ERR_UNKNOWN. PI_HjoList is only read.
+        ' the user accepts it, otherwise C_ERROR. PI_HjoList is only read.
         Const THIS_METHOD_NAME As String = CLASS_NAME & "ErrCheckItiranYayoiBmn"
 
         Dim strErrMsg As String = ""
         Dim lngFncRtn As Integer
         Dim rowHjoName As String = ""
         Dim idx As Integer
-        ErrCheckItiranYayoiBmn = C_ERR_UNKNOWN
+        ErrCheckItiranYayoiBmn = C_ERROR
 
         Try
 
@@ -42,8 +42,8 @@ Partial Public Class StaffMasterForm
                                                             strErrMsg)           ' 登録済みの処理
             ' -100 means the database already has this department code on another department. Yes
             ' disables the form again and goes on to C_OK; No leaves the editor open on the cell
-            ' and returns C_ERR_UNKNOWN. The sheet is not also checked on this path, so there is
-            ' at most one prompt. Any other negative return ends with C_ERR_UNKNOWN and shows
+            ' and returns C_ERROR. The sheet is not also checked on this path, so there is
+            ' at most one prompt. Any other negative return ends with C_ERROR and shows
             ' whatever the callee put in strErrMsg.
             If lngFncRtn = -100 Then
                 Me.Enabled = True
@@ -121,7 +121,7 @@ Partial Public Class StaffMasterForm
         Dim lngFncRtn As Integer
         Dim rowHjoName As String = ""
         Dim idx As Integer
-        ErrCheckItiranBugyoBmn = C_ERR_UNKNOWN
+        ErrCheckItiranBugyoBmn = C_ERROR
 
         Try
 
@@ -214,7 +214,7 @@ Partial Public Class StaffMasterForm
         Dim lngFncRtn As Integer
         Dim rowHjoName As String = ""
         Dim idx As Integer
-        ErrCheckItiranBugyoBmn_i = C_ERR_UNKNOWN
+        ErrCheckItiranBugyoBmn_i = C_ERROR
 
         Try
 
@@ -300,7 +300,7 @@ Partial Public Class StaffMasterForm
         Dim lngFncRtn As Integer
         Dim rowHjoName As String = ""
         Dim idx As Integer
-        ErrCheckItiranDaijinBmn = C_ERR_UNKNOWN
+        ErrCheckItiranDaijinBmn = C_ERROR
 
         Try
 
@@ -394,7 +394,7 @@ Partial Public Class StaffMasterForm
         Dim flgWriteUpd As Boolean
         Dim ItiranCds As New List(Of String)
 
-        FncErrCheckTanto = C_ERR_UNKNOWN
+        FncErrCheckTanto = C_ERROR
 
         Try
 
@@ -520,7 +520,7 @@ Partial Public Class StaffMasterForm
         Dim oneRec As OfficeRepository.OfficeRecord
         oneRec = New OfficeRepository.OfficeRecord
 
-        KousinJigyou = C_ERR_UNKNOWN
+        KousinJigyou = C_ERROR
 
         Try
 
@@ -620,7 +620,7 @@ Partial Public Class StaffMasterForm
         Dim WriteData As OfficeRepository.OfficeRecord
         Dim TransFlg As Boolean
 
-        JigyouWriteList = C_ERR_UNKNOWN
+        JigyouWriteList = C_ERROR
 
         Try
 
@@ -704,7 +704,7 @@ Partial Public Class StaffMasterForm
         Dim oneRec As CLS_M28_Buka.gtypBuka
         oneRec = New CLS_M28_Buka.gtypBuka
 
-        KousinBuka = C_ERR_UNKNOWN
+        KousinBuka = C_ERROR
 
         Try
 

@@ -113,7 +113,7 @@ Partial Public Class StaffMasterForm
                     End If
 
                     '追加or更新
-                    If rec.KousinSiji <> MstDef.defKousin.Non Then
+                    If rec.KousinSiji <> MstDef.defKousin.Skip Then
                         ' The code is read for every collected row, because delete needs only the
                         ' code.
                         rec.Code = .Cells(intRow, 4).Text

@@ -848,7 +848,7 @@ Partial Class StaffMasterForm
         Me.txtItiranMstCd.orgNeedKeyDownSansyo = True
         Me.txtItiranMstCd.orgNeedValidCheck = True
         Me.txtItiranMstCd.orgNeedZaikoYou = False
-        Me.txtItiranMstCd.orgSiyoFlg = ActiveStatusCodes.ActiveStatusKind.SiyoAll
+        Me.txtItiranMstCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtItiranMstCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtItiranMstCd.Size = New System.Drawing.Size(47, 22)
         Me.txtItiranMstCd.TabIndex = 2

@@ -13,6 +13,7 @@ Partial Public Class StaffMasterForm
 
 #Region "定数など"
     ' スタイル名称(Cell Type)
+    Private Const CLASS_NAME As String = "StaffMasterForm."                 ' クラス名（メソッド名の接頭辞）
     Private Const C_STYLENAME_DELCHK As String = "styDelChk"                ' 削除チェックボックス用
     Private Const C_STYLENAME_TEXT As String = "styText"                    ' テキスト用(0)
     Private Const C_STYLENAME_TEXT_RIGHT As String = "styTextRight"         ' 数字右寄せ  
@@ -32,6 +33,13 @@ Partial Public Class StaffMasterForm
     Private m_jgData As List(Of OfficeRepository.OfficeRecord)              ' 事業データ
     Private m_bkData As List(Of CLS_M28_Buka.gtypBuka)                      ' 部門データ
     Private m_tnData As List(Of CLS_M29_Tanto.gtypTanto)                    ' 担当者データ
+
+    ''' <summary>表示中のマスタ（値は spdMaster のシート番号）</summary>
+    Private Enum SheetKind As Integer
+        Jigyou = 0  '事業所
+        Buka = 1    '部課
+        Tanto = 2   '担当者
+    End Enum
 
     Private m_curSht As SheetKind                                           ' カレントシート
     Private m_curRow As Integer                                             ' カレントセルの行

@@ -28,13 +28,13 @@ Partial Public Class SalesReferenceForm
             End If
 
             nRtn = SetShortcutsAll(strErrMsg)
-            If nRtn <> cFRM_NORMAL Then
+            If nRtn <> FK01.RC_SUB_NORMAL_END Then
                 Exit Try
             Else
 
                 '通貨リストの設定
-                nRtn = MDL_FK25.FK25_SetTukaLst(_currencyList, False, strErrMsg)
-                If nRtn <> cFRM_NORMAL Then
+                nRtn = MDL_FK25.FK25_SetTukaLst(_currencyList, 0, strErrMsg, Nothing)
+                If nRtn <> FK01.RC_SUB_NORMAL_END Then
                     ' Only return code 15 gets its message replaced here; any other failure keeps
                     ' the message the currency routine returned.
                     If nRtn = 15 Then
@@ -46,18 +46,18 @@ Partial Public Class SalesReferenceForm
 
                 '伝票機能の違いによる表示制御
                 nRtn = DispSetting_By_DenpyoKinou(strErrMsg)
-                If nRtn <> cFRM_NORMAL Then
+                If nRtn <> FK01.RC_SUB_NORMAL_END Then
                     Exit Try
                 End If
 
                 'ヘッダ部を縮める
                 nRtn = ShrinkHeaderPanel(strErrMsg)
-                If nRtn <> cFRM_NORMAL Then
+                If nRtn <> FK01.RC_SUB_NORMAL_END Then
                     Exit Try
                 End If
 
                 nRtn = SpdInitialize(strErrMsg)
-                If nRtn <> cFRM_NORMAL Then
+                If nRtn <> FK01.RC_SUB_NORMAL_END Then
                     Exit Try
                 End If
 
@@ -327,7 +327,7 @@ Partial Public Class SalesReferenceForm
                 Dim ret As Integer = FK03Uri.ShowSansyo(Me, lstDenpyo, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.Include)
                 ' Once the search dialog closes, this window is brought back to the front.
                 FK01.FK01_FncToTopGamen(Me.Handle, "")
-                If ret = cFRM_NORMAL Then
+                If ret = FK01.RC_SUB_NORMAL_END Then
                     ' Only the first entry of the result list is used.
                     txtDenNo.Text = lstDenpyo(0).DEN_NO
                     txtDenNo.Modified = False
@@ -359,7 +359,7 @@ Partial Public Class SalesReferenceForm
                 If Trim(txtDenNo.Text) = "" Then
                     Dim ret As Integer = FK03Uri.ShowSansyo(Me, lstDenpyo, FK03Uri.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Uri.genmFK03UriInitialCond_LogData.Include)
                     FK01.FK01_FncToTopGamen(Me.Handle, "")
-                    If ret = cFRM_NORMAL Then
+                    If ret = FK01.RC_SUB_NORMAL_END Then
                         Dim mytoksk As FK03Uri.gtypFK03Uri = lstDenpyo(0)
                         txtDenNo.Text = mytoksk.DEN_NO
                         txtDenNo.Modified = False
@@ -402,7 +402,7 @@ Partial Public Class SalesReferenceForm
         If txtDenNo.Modified = False Then Exit Sub
         If txtDenNo.Text <> "" Then
             nRtn = FK03Uri.GetDenpyoLstWithLog(txtDenNo.Text, lstDenpyo, strErrMsg)
-            If nRtn = cFRM_NORMAL Then
+            If nRtn = FK01.RC_SUB_NORMAL_END Then
                 ' With a single hit, the first entry is used. With more than one, the chooser
                 ' decides the index.
                 Dim idxDenpyo As Integer = 0
@@ -653,7 +653,7 @@ Partial Public Class SalesReferenceForm
     End Sub
 
     ''' <summary>
-    ''' Registers the named cell styles that the grid columns use. Returns cFRM_NORMAL only when
+    ''' Registers the named cell styles that the grid columns use. Returns FK01.RC_SUB_NORMAL_END only when
     ''' every style was added. Otherwise it returns -255 at the first failure, keeping the message
     ''' set by SpdComm, and any styles after it are not registered.
     ''' </summary>
@@ -826,7 +826,7 @@ Partial Public Class SalesReferenceForm
             End If
 
 
-            SpdMakeNamedStyle = cFRM_NORMAL
+            SpdMakeNamedStyle = FK01.RC_SUB_NORMAL_END
             Exit Function
 
 

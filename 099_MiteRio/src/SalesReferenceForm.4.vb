@@ -35,11 +35,11 @@ Partial Public Class SalesReferenceForm
                 .DanSuu = 2
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                ' Display fields are the SheetFieldId values below DISP_SURYO and work fields run
-                ' from DISP_SURYO to MAX_VALUE - 1, so the enum order decides which fields appear
+                ' Display fields are the SheetFieldId values below Count_Dsp and work fields run
+                ' from Count_Dsp to Count_All - 1, so the enum order decides which fields appear
                 ' on screen.
-                .FldCnt_Dsp = SheetFieldId.DISP_SURYO
-                .FldCnt_All = SheetFieldId.MAX_VALUE
+                .FldCnt_Dsp = SheetFieldId.Count_Dsp
+                .FldCnt_All = SheetFieldId.Count_All
                 ' Fld is indexed directly by SheetFieldId value.
                 ReDim .Fld(.FldCnt_All - 1)
 
@@ -48,7 +48,7 @@ Partial Public Class SalesReferenceForm
             End With
 
             Dim intIdx As Integer
-            For intIdx = 0 To SheetFieldId.DISP_SURYO - 1
+            For intIdx = 0 To SheetFieldId.Count_Dsp - 1
                 With m_SpdInfo.Fld(intIdx)
                     .Initialize()
                     .Nm = CType(intIdx, SheetFieldId).ToString
@@ -60,72 +60,72 @@ Partial Public Class SalesReferenceForm
                     ' upper and 1 lower. A display enum value without a Case here falls to Case
                     ' Else and fails the whole setup.
                     Select Case intIdx
-                        Case SheetFieldId.DEN_NO
+                        Case SheetFieldId.JYU_NO
                             .Retu = 0 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.TOKSK_MEI
+                        Case SheetFieldId.JLINE_NO
                             .Retu = 0 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
-                        Case SheetFieldId.SYONO
+                        Case SheetFieldId.DENKU_RM
                             .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.SEIKYU_SAKI_MEI
+                        Case SheetFieldId.HIN_CD
                             .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.GYO_BIKO
+                        Case SheetFieldId.HIN_NM1
                             ' Spans columns 2 and 3 in the lower tier, so ColCnt_Dsp reaches at
                             ' least 4 from this field alone.
                             .Retu = 2 : .Dan = 1 : .ColSpan = 2 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.TOKSK_PSN_MEI
+                        Case SheetFieldId.KIKAKU
                             .Retu = 3 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.TEKIYO_TEXT
+                        Case SheetFieldId.SOUKO_CD
                             .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.RENRAKU_CMT_SND
+                        Case SheetFieldId.SOUKO_RM
                             .Retu = 4 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.GENNA_KBN_MEISYO
+                        Case SheetFieldId.LOT_NO
                             .Retu = 5 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.HIMOKU_GRP_MEI
+                        Case SheetFieldId.LOT_RENBAN
                             .Retu = 5 : .Dan = 1 : .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO : .ValueAsNewRow = 0
-                        Case SheetFieldId.KEIGEN_RITU
+                        Case SheetFieldId.SELL_BY_YMD
                             .Retu = 6 : .Dan = 1 : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-                        Case SheetFieldId.SEIKY_KYOTU_CMT
+                        Case SheetFieldId.G_TANKA_FL
                             .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = 0
-                        Case SheetFieldId.KAKE_NO_KBN_MEI
+                        Case SheetFieldId.TANKA_FL
                             .Retu = 7 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                        Case SheetFieldId.SONOTA_CMT
+                        Case SheetFieldId.IRI_SUR
                             .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case SheetFieldId.NEBIKI_RITU
+                        Case SheetFieldId.CASE_SUR
                             .Retu = 8 : .Dan = 1 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case SheetFieldId.SONOTA_KBN_MEI
+                        Case SheetFieldId.JUR
                             .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
-                        Case SheetFieldId.TENPU_PDF_FILE_NM
+                        Case SheetFieldId.JUR_TANI_NM
                             .Retu = 10 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.PRT_HAITASAKI_MEI
+                        Case SheetFieldId.SUR
                             .Retu = 9 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
-                        Case SheetFieldId.TEKIYO_TEXT_MEI
+                        Case SheetFieldId.TANI_NM
                             .Retu = 10 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.URIKAKE_ZAN_RITU
+                        Case SheetFieldId.GAI_TANKA
                             .Retu = 11 : .Dan = 0 : .CellStyleNm = C_STYLENAME_GAI_TANKA : .ValueAsNewRow = 0D
-                        Case SheetFieldId.URIKAKE_ZAN_GAK
+                        Case SheetFieldId.GAI_KIN
                             .Retu = 11 : .Dan = 1 : .CellStyleNm = C_STYLENAME_GAI_KIN : .ValueAsNewRow = 0D
-                        Case SheetFieldId.SYOHIZEI_NYURYOKU_HOHO_MEI
+                        Case SheetFieldId.GENTANKA
                             .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case SheetFieldId.RENRAKU_CMT_RCV
+                        Case SheetFieldId.GEN_ZEIOFF_MOTO
                             .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case SheetFieldId.TAISYO_KIKAN
+                        Case SheetFieldId.TANKA
                             .Retu = 12 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                        Case SheetFieldId.URIAGE_DAICHO_HAKKO_FL_MEI
+                        Case SheetFieldId.KIN
                             .Retu = 13 : .Dan = 1 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case SheetFieldId.NHK_KOKYAKU_KBN_MEI
+                        Case SheetFieldId.BIKOU
                             .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.BODY_SPACE1
+                        Case SheetFieldId.BIKOU2
                             .Retu = 14 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                        Case SheetFieldId.SYOHIN_KEY
+                        Case SheetFieldId.CHECK_MK
                             .Retu = 15 : .Dan = 1 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
-                        Case SheetFieldId.BODY_SPACE2
+                        Case SheetFieldId.UGSF_FL
                             .Retu = 16 : .Dan = 0 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
-                        Case SheetFieldId.SYOHIN_MEI
+                        Case SheetFieldId.KAZEI_RM
                             .Retu = 16 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                        Case SheetFieldId.BIKO_TEXT
+                        Case SheetFieldId.GEN_ZEIOFF_Haifugo
                             .Retu = 17 : .Dan = 0 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                        Case SheetFieldId.SURYO_KBN_MEI
+                        Case SheetFieldId.HAIFU_KIN
                             .Retu = 17 : .Dan = 1 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
 
                         Case Else
@@ -151,7 +151,7 @@ Partial Public Class SalesReferenceForm
             ' to column 18 tier 0, the second to column 18 tier 1, the third to column 19 tier 0.
             Dim intRetu As Integer = m_SpdInfo.ColCnt_Dsp
             Dim intDan As Integer = -1
-            For intIdx = SheetFieldId.DISP_SURYO To SheetFieldId.MAX_VALUE - 1
+            For intIdx = SheetFieldId.Count_Dsp To SheetFieldId.Count_All - 1
                 intDan += 1
                 If intDan > 1 Then
                     intDan = 0
@@ -169,10 +169,10 @@ Partial Public Class SalesReferenceForm
                     .IsSkip = True
                     .CanEditAsNewRow = False
 
-                    ' Only DISP_SURYO is handled; any further work field added to the enum needs
+                    ' Only Count_Dsp (Dummy) is handled; any further work field added to the enum needs
                     ' its own Case or the setup fails.
                     Select Case intIdx
-                        Case SheetFieldId.DISP_SURYO
+                        Case SheetFieldId.Count_Dsp
                             .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf _
@@ -251,7 +251,7 @@ Partial Public Class SalesReferenceForm
 
             PO_ErrMsg = ""
 
-            With m_SpdInfo.Fld(SheetFieldId.TOKSK_PSN_MEI)
+            With m_SpdInfo.Fld(SheetFieldId.KIKAKU)
                 ' The header caption for TOKSK_PSN_MEI comes from AppCommon.gstrKIKAKU_TITLE
                 ' rather than being fixed in this form.
                 Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
@@ -260,12 +260,12 @@ Partial Public Class SalesReferenceForm
             ' TEKIYO_TEXT and RENRAKU_CMT_SND share column 4 in tiers 0 and 1; disabling both
             ' leaves no displayed field there, which lets SpdInitialize hide the whole column.
             If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(SheetFieldId.TEKIYO_TEXT)
+                With m_SpdInfo.Fld(SheetFieldId.SOUKO_CD)
                     .IsYuko = False
                     .IsDisp = False
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(SheetFieldId.RENRAKU_CMT_SND)
+                With m_SpdInfo.Fld(SheetFieldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -275,12 +275,12 @@ Partial Public Class SalesReferenceForm
             ' The same applies to the case-quantity fields SONOTA_CMT and NEBIKI_RITU, which share
             ' column 8.
             If FK01.gunyUSE_IRISU_CASE <> FKDef.genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(SheetFieldId.SONOTA_CMT)
+                With m_SpdInfo.Fld(SheetFieldId.IRI_SUR)
                     .IsYuko = False
                     .IsDisp = False
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(SheetFieldId.NEBIKI_RITU)
+                With m_SpdInfo.Fld(SheetFieldId.CASE_SUR)
                     .IsYuko = False
                     .IsDisp = False
                     Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -412,7 +412,7 @@ Partial Public Class SalesReferenceForm
             Next
 
             'Detailデータ
-            With m_SpdInfo.Fld(SheetFieldId.URIKAKE_ZAN_RITU)
+            With m_SpdInfo.Fld(SheetFieldId.GAI_TANKA)
                 ' Only the column is toggled, so URIKAKE_ZAN_GAK, which shares column 11 in the
                 ' lower tier, is shown or hidden together with URIKAKE_ZAN_RITU.
                 Me.spd1_Main.Columns(.Retu).Visible = blnNaigai
@@ -523,7 +523,7 @@ Partial Public Class SalesReferenceForm
 
             ' IsDisp is read here, so DispSetting_By_DenpyoKinou must have run before this for its
             ' disabled fields to hide their columns.
-            For intIdx = 0 To SheetFieldId.DISP_SURYO - 1
+            For intIdx = 0 To SheetFieldId.Count_Dsp - 1
                 With m_SpdInfo.Fld(intIdx)
                     If .IsDisp = True Then
                         Dim intRetu As Integer
@@ -664,7 +664,7 @@ Partial Public Class SalesReferenceForm
                     ' that is caught and shown, and m_Mode stays unchanged.
                     If m_Rireki(m_nRirekiPos).DEN_NO = 999999999 Then
                         '消費税
-                        With m_SpdInfo.Fld(SheetFieldId.URIAGE_DAICHO_HAKKO_FL_MEI)
+                        With m_SpdInfo.Fld(SheetFieldId.KIN)
                             Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "消費税額"
                         End With
                         Me.lblArariGak_Title.Visible = False
@@ -684,7 +684,7 @@ Partial Public Class SalesReferenceForm
                         ' over the label visibility set there. Only the input and discount totals
                         ' are made visible again; the profit and tax labels keep whatever
                         ' visibility they already had.
-                        With m_SpdInfo.Fld(SheetFieldId.URIAGE_DAICHO_HAKKO_FL_MEI)
+                        With m_SpdInfo.Fld(SheetFieldId.KIN)
                             Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "売上金額"
                         End With
                         Me.lblInpKinSum_Title.Visible = True
@@ -733,7 +733,7 @@ Partial Public Class SalesReferenceForm
 
                     If m_Rireki(m_nRirekiPos).DEN_NO = 999999999 Then
                         '消費税
-                        With m_SpdInfo.Fld(SheetFieldId.URIAGE_DAICHO_HAKKO_FL_MEI)
+                        With m_SpdInfo.Fld(SheetFieldId.KIN)
                             Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "消費税額"
                         End With
                         Me.lblArariGak_Title.Visible = False
@@ -749,7 +749,7 @@ Partial Public Class SalesReferenceForm
                         Me.lblZeiSum_Title.Visible = False
                         Me.lblZeiSum.Visible = False
                     Else
-                        With m_SpdInfo.Fld(SheetFieldId.URIAGE_DAICHO_HAKKO_FL_MEI)
+                        With m_SpdInfo.Fld(SheetFieldId.KIN)
                             Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "売上金額"
                         End With
                         Me.lblInpKinSum_Title.Visible = True

@@ -233,8 +233,8 @@ Partial Public Class SalesReferenceForm
             If P_OneHd.DEN_NO <> 999999999 Then
                 Select Case P_OneHd.TAX_PROC_FL
                     Case FKDef.genmTaxProcFl.DenSoto,
-                         FKDef.genmTaxProcFl.DenUtiTIkuti,
-                         FKDef.genmTaxProcFl.DenUtiTTogou
+                         FKDef.genmTaxProcFl.DenUti,
+                         FKDef.genmTaxProcFl.DenMeisaiSoto
 
                         ' Slip-level tax equals the summed line tax only for these three modes;
                         ' every other mode gets 0.
@@ -493,8 +493,8 @@ Partial Public Class SalesReferenceForm
             If P_OneHd.DEN_NO <> 999999999 Then
                 Select Case P_OneHd.TAX_PROC_FL
                     Case FKDef.genmTaxProcFl.DenSoto,
-                         FKDef.genmTaxProcFl.DenUtiTIkuti,
-                         FKDef.genmTaxProcFl.DenUtiTTogou
+                         FKDef.genmTaxProcFl.DenUti,
+                         FKDef.genmTaxProcFl.DenMeisaiSoto
 
                         P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum
 

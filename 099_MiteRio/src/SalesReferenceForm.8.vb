@@ -235,7 +235,7 @@ Partial Public Class SalesReferenceForm
             End With
 
             '   照会画面起動
-            If (ShowSansyo(Me, "伝票No", l_typStyles, l_lstData, PO_SelIdx) <> 0) Then GoTo FuncEnd
+            If (FK05.ShowSansyo(Me, "伝票No", l_typStyles, l_lstData, PO_SelIdx) <> 0) Then GoTo FuncEnd
 
             l_nRtn = 0
 
@@ -437,7 +437,7 @@ FuncEnd:
                     Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case FKDef.genmLogKbn.Init
+                    Case FKDef.genmLogKbn.Cur
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

@@ -57,10 +57,10 @@ Public Class FRM_C22_001
             SlipImportHelpers.g_clsSirsk = New CLS_M42_Sirsk(FK01.gcnnMain)   '仕入先クラス初期処理
             SlipImportHelpers.g_clsTan = New CLS_M29_Tanto(FK01.gcnnMain)   '担当者クラス初期処理
             SlipImportHelpers.g_clsHin = New CLS_M52_Hin(FK01.gcnnMain)     '品種マスタクラス初期処理
-            SlipImportHelpers.g_clsJyu = New OrderData(FK01.gcnnMain)     '受注クラス初期処理
+            SlipImportHelpers.g_clsJyu = New CLS_D06_Jyu(FK01.gcnnMain)     '受注クラス初期処理
             SlipImportHelpers.g_clsUri = New CLS_D11_Uri(FK01.gcnnMain)     '売上クラス初期処理
-            SlipImportHelpers.g_clsHtu = New PurchaseOrderData(FK01.gcnnMain)     '発注クラス初期処理
-            SlipImportHelpers.g_clsSir = New PurchaseClasses(FK01.gcnnMain)     '仕入クラス初期処理
+            SlipImportHelpers.g_clsHtu = New CLS_D21_Htu(FK01.gcnnMain)     '発注クラス初期処理
+            SlipImportHelpers.g_clsSir = New CLS_D31_Sir(FK01.gcnnMain)     '仕入クラス初期処理
             SlipImportHelpers.g_clsKaisyu = New CLS_M23_Kaisyu(FK01.gcnnMain)     '回収条件クラス初期処理
             SlipImportHelpers.g_clsKazei = New CLS_M01_Kazei(FK01.gcnnMain)     '課税区分クラス初期処理
             SlipImportHelpers.g_clsHinSyu = New ProductTypeRepository(FK01.gcnnMain)   '品種種別クラス初期処理

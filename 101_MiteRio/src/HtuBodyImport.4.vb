@@ -245,8 +245,8 @@ Partial Module HtuBodyImport
 
         Dim iRtn As Integer = -255
         Dim iRet As Integer
-        Dim HtuHdStruct As New PurchaseOrderData.PurchaseOrderHeader
-        Dim HtuBdStruct As New PurchaseOrderData.PurchaseOrderDetail
+        Dim HtuHdStruct As New CLS_D21_Htu.gtypHtuHd
+        Dim HtuBdStruct As New CLS_D21_Htu.gtypHtuBd
         Dim strDenNo As String = ""
         Dim lngDentyp As Integer = 1
         Dim dt1 As DataTable = New DataTable
@@ -429,7 +429,7 @@ Label_exit:
     ' 発注ヘッダー情報格納処理（登録）
     '------------------------------------------------------
     Private Function SetHtuStructForAdd(ByVal PI_ImpData As DataRow, _
-        ByRef PO_HdStruct As PurchaseOrderData.PurchaseOrderHeader, _
+        ByRef PO_HdStruct As CLS_D21_Htu.gtypHtuHd, _
         ByRef PO_ErrMsg As String) As Integer
 
         Dim iRtn As Integer = -255
@@ -515,7 +515,7 @@ Label_exit:
                     PO_HdStruct.TAX_HSU_FL = SlipImportHelpers.g_SirskLst(CType(PI_ImpData("SirskLstIdx"), Integer)).SirskMst.TAX_HSU_FL
                 End If
                 PO_HdStruct.CNTER_Sir = -1
-                PO_HdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add
+                PO_HdStruct.KousinSiji = CLS_D21_Htu.enmKouSiji.Add
             End If
 
             If HasError = True Then

@@ -10,8 +10,8 @@ Partial Module HtuBodyImport
     ''' <returns>0:OK, 0以外:error</returns>
     '''=========================================================================
     Private Function SetHtuBdStructForAdd(ByRef PO_ImpData As DataRow,
-                                          ByRef PO_HdStruct As PurchaseOrderData.PurchaseOrderHeader,
-                                          ByRef PO_BdStruct As PurchaseOrderData.PurchaseOrderDetail,
+                                          ByRef PO_HdStruct As CLS_D21_Htu.gtypHtuHd,
+                                          ByRef PO_BdStruct As CLS_D21_Htu.gtypHtuBd,
                                           ByVal PI_BodySeq As Integer,
                                           ByRef PO_ErrMsg As String) As Integer
 
@@ -171,7 +171,7 @@ Partial Module HtuBodyImport
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
             PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
-            PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
+            PO_BdStruct.KousinSiji = CLS_D21_Htu.enmKouSiji.Add     '更新指示区分
 
             ' A calculation failure does not stop the row. The detail is still filled and the
             ' failure is already in m_ImpErrLst, so -50 tells the caller the row has logged
@@ -200,8 +200,8 @@ Partial Module HtuBodyImport
     ''' line is left empty.
     ''' </summary>
     Private Function SetHtuBdStructForAdd_Nebiki(ByRef PO_ImpData As DataRow,
-                                          ByRef PO_HdStruct As PurchaseOrderData.PurchaseOrderHeader,
-                                          ByRef PO_BdStruct As PurchaseOrderData.PurchaseOrderDetail,
+                                          ByRef PO_HdStruct As CLS_D21_Htu.gtypHtuHd,
+                                          ByRef PO_BdStruct As CLS_D21_Htu.gtypHtuBd,
                                           ByVal PI_BodySeq As Integer,
                                           ByRef PO_ErrMsg As String) As Integer
 
@@ -316,7 +316,7 @@ Partial Module HtuBodyImport
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
             PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
-            PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
+            PO_BdStruct.KousinSiji = CLS_D21_Htu.enmKouSiji.Add     '更新指示区分
 
             If lw_HasErr Then
                 lw_Ret = -50
@@ -340,8 +340,8 @@ Partial Module HtuBodyImport
     ''' weight is zero when SYOKEIHI_FL is 1, and the line's delivery date is left empty.
     ''' </summary>
     Private Function SetHtuBdStructForAdd_Keihi(ByRef PO_ImpData As DataRow,
-                                          ByRef PO_HdStruct As PurchaseOrderData.PurchaseOrderHeader,
-                                          ByRef PO_BdStruct As PurchaseOrderData.PurchaseOrderDetail,
+                                          ByRef PO_HdStruct As CLS_D21_Htu.gtypHtuHd,
+                                          ByRef PO_BdStruct As CLS_D21_Htu.gtypHtuBd,
                                           ByVal PI_BodySeq As Integer,
                                           ByRef PO_ErrMsg As String) As Integer
 
@@ -456,7 +456,7 @@ Partial Module HtuBodyImport
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
             PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
-            PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
+            PO_BdStruct.KousinSiji = CLS_D21_Htu.enmKouSiji.Add     '更新指示区分
 
             If lw_HasErr Then
                 lw_Ret = -50
@@ -485,8 +485,8 @@ Partial Module HtuBodyImport
     ''' <returns>0:OK, 0以外:error</returns>
     '''=========================================================================
     Private Function SetHtuBdStructForAdd_Tekiyou(ByRef PO_ImpData As DataRow,
-                                                  ByRef PO_HdStruct As PurchaseOrderData.PurchaseOrderHeader,
-                                                  ByRef PO_BdStruct As PurchaseOrderData.PurchaseOrderDetail,
+                                                  ByRef PO_HdStruct As CLS_D21_Htu.gtypHtuHd,
+                                                  ByRef PO_BdStruct As CLS_D21_Htu.gtypHtuBd,
                                                   ByVal PI_BodySeq As Integer,
                                                   ByRef PO_ErrMsg As String) As Integer
 
@@ -550,7 +550,7 @@ Partial Module HtuBodyImport
 
             PO_BdStruct.IKKATUZEI = 0                           '一括税計算額(使用しない)
             PO_BdStruct.INPMAN = FK01.gstrInpMan          '作業者
-            PO_BdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add     '更新指示区分
+            PO_BdStruct.KousinSiji = CLS_D21_Htu.enmKouSiji.Add     '更新指示区分
 
             ' This builder records nothing in m_ImpErrLst. It returns 0 unless an exception
             ' occurs, in which case it returns -255.

@@ -21,7 +21,7 @@ Partial Module HtuBodyImport
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns>0:正常終了　0以外:異常終了</returns>
     ''' <remarks></remarks>
-    Private Function UpdateHtuStruct(ByRef PO_HdStruct As PurchaseOrderData.PurchaseOrderHeader,
+    Private Function UpdateHtuStruct(ByRef PO_HdStruct As CLS_D21_Htu.gtypHtuHd,
                                      PI_Sirsk As CLS_M42_Sirsk.gtypSirsk,
                                      PI_MaxBodySeq As Integer,
                                      ByRef PO_ErrMsg As String) As Integer
@@ -30,7 +30,7 @@ Partial Module HtuBodyImport
         Dim RtnInt As Integer = -255
 
         'データクラスに渡す発注入力構造体
-        Dim HtuBdStruct As New PurchaseOrderData.PurchaseOrderDetail
+        Dim HtuBdStruct As New CLS_D21_Htu.gtypHtuBd
         Dim bAutoCalcZei As Boolean = False
         Dim strDenKu As String = ""
         ' Tax lines are numbered from gunyTAX_LAST_LINE_NO, adding 1 per tax line.
@@ -175,7 +175,7 @@ Partial Module HtuBodyImport
                             HtuBdStruct.INPMAN = FK01.gstrInpMan
 
                             'データクラスへの更新指示（新規追加）
-                            HtuBdStruct.KousinSiji = PurchaseOrderData.UpdateMode.Add
+                            HtuBdStruct.KousinSiji = CLS_D21_Htu.enmKouSiji.Add
 
                             PO_HdStruct.Bd.Add(HtuBdStruct)
 
@@ -384,7 +384,7 @@ ExitFunction:
                     End If
 
                     'データクラスでデータの復元を行う
-                    Dim aHtuHd As New List(Of PurchaseOrderData.PurchaseOrderHeader)
+                    Dim aHtuHd As New List(Of CLS_D21_Htu.gtypHtuHd)
                     IntRtn = g_clsHtu.GetDenpyoLst(aHtuHd, _
                                                    PO_ErrMsg, _
                                                    True)
@@ -570,7 +570,7 @@ ExitFunction:
                 End If
 
                 'インポート区分を指定にする
-                sbSQL.AppendLine(" JH.IMPORT_FL = " & CShort(PurchaseOrderData.enmImportFl.Import) & " AND ")
+                sbSQL.AppendLine(" JH.IMPORT_FL = " & 1 & " AND ")
 
                 '会社コード
                 sbSQL.AppendLine(" JH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' ")

@@ -17,7 +17,7 @@ Partial Module HtuBodyImport
     Dim m_ImpDataErrLst As New List(Of typImpErr)
     Dim m_ImpDataErrLst_Den As New List(Of typImpErr_Den)
 
-    Dim _htuHeaders As New List(Of PurchaseOrderData.PurchaseOrderHeader)    '取込対象発注データヘッダ(ボディ主)リスト 
+    Dim _htuHeaders As New List(Of CLS_D21_Htu.gtypHtuHd)    '取込対象発注データヘッダ(ボディ主)リスト 
     Dim m_ImpErrLst As New List(Of typImpErr)                  '取込エラー内容リスト
     Dim _importWarnings As New List(Of typImpErr)                  '取込警告内容リスト
 

@@ -276,8 +276,8 @@ Final:
 
         Dim LC_Sts As Integer = -255
         Dim LW_Sts As Integer
-        Dim LW_SirHd As PurchaseClasses.PurchaseHeader = New PurchaseClasses.PurchaseHeader
-        Dim LW_SirBd As PurchaseClasses.PurchaseDetail = New PurchaseClasses.PurchaseDetail
+        Dim LW_SirHd As CLS_D31_Sir.gtypSirHd = New CLS_D31_Sir.gtypSirHd
+        Dim LW_SirBd As CLS_D31_Sir.gtypSirBd = New CLS_D31_Sir.gtypSirBd
         Dim LW_tmpImpKey As String = ""
         Dim LW_rono As Integer = 1
         Dim LW_dt As New DataTable

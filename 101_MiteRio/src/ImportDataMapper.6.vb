@@ -12,7 +12,7 @@ Partial Module ImportDataMapper
     '             
     ' 備考 : 
     '-----------------------------------------------------------------------------
-    Private Function SetSirStructForAdd(ByVal PI_ImpData As DataRow, ByRef PO_HdStruct As PurchaseClasses.PurchaseHeader, ByRef PO_ErrMsg As String) As Integer
+    Private Function SetSirStructForAdd(ByVal PI_ImpData As DataRow, ByRef PO_HdStruct As CLS_D31_Sir.gtypSirHd, ByRef PO_ErrMsg As String) As Integer
         ' Builds the header of an added purchase slip from one import row. Returns 0 on success,
         ' -50 when the settlement date cannot be worked out (the row is already in the error
         ' list), and -255 on an exception, with the message in PO_ErrMsg.
@@ -175,7 +175,7 @@ Partial Module ImportDataMapper
 
                 PO_HdStruct.CNTER_Sir = -1
 
-                PO_HdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
+                PO_HdStruct.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
             End If
 
             If wErrFlg = True Then
@@ -202,8 +202,8 @@ Partial Module ImportDataMapper
     ' 備考 : 
     '-----------------------------------------------------------------------------
     Private Function SetSirBdStructForAdd(ByRef PO_ImpData As DataRow, _
-                                            ByRef PO_HdStruct As PurchaseClasses.PurchaseHeader, _
-                                            ByRef PO_BdStruct As PurchaseClasses.PurchaseDetail, _
+                                            ByRef PO_HdStruct As CLS_D31_Sir.gtypSirHd, _
+                                            ByRef PO_BdStruct As CLS_D31_Sir.gtypSirBd, _
                                             ByVal PI_BodySeq As Integer, ByRef PO_ErrMsg As String) As Integer
 
         ' Builds one detail line of an added slip. It reads TUKA_CD, RATE, DEN_YMD, TAX_PROC_FL,
@@ -479,7 +479,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             ' Both the error and success paths mark the line as an addition before returning.
-            PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
+            PO_BdStruct.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
             If wErrFlg = True Then
                 Return (-50)
             Else

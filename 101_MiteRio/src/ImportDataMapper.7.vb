@@ -15,8 +15,8 @@ Partial Module ImportDataMapper
     '              それ以外    - エラー
     '================================================================================
     Private Function SetSirBdStructForAdd_Nebiki(ByRef PO_ImpData As DataRow,
-                                            ByRef PO_HdStruct As PurchaseClasses.PurchaseHeader,
-                                            ByRef PO_BdStruct As PurchaseClasses.PurchaseDetail,
+                                            ByRef PO_HdStruct As CLS_D31_Sir.gtypSirHd,
+                                            ByRef PO_BdStruct As CLS_D31_Sir.gtypSirBd,
                                             ByVal PI_BodySeq As Integer,
                                             ByRef PO_ErrMsg As String) As Integer
 
@@ -250,7 +250,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示
-            PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
+            PO_BdStruct.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
 
             If errFlag = True Then
@@ -278,8 +278,8 @@ Partial Module ImportDataMapper
     '              それ以外    - エラー
     '================================================================================
     Private Function SetSirBdStructForAdd_Keihi(ByRef PO_ImpData As DataRow,
-                                            ByRef PO_HdStruct As PurchaseClasses.PurchaseHeader,
-                                            ByRef PO_BdStruct As PurchaseClasses.PurchaseDetail,
+                                            ByRef PO_HdStruct As CLS_D31_Sir.gtypSirHd,
+                                            ByRef PO_BdStruct As CLS_D31_Sir.gtypSirBd,
                                             ByVal PI_BodySeq As Integer,
                                             ByRef PO_ErrMsg As String) As Integer
 
@@ -477,7 +477,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示
-            PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
+            PO_BdStruct.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
 
             If errFlag = True Then
@@ -501,8 +501,8 @@ Partial Module ImportDataMapper
     '              それ以外    - エラー
     '================================================================================
     Private Function SetSirBdStructForAdd_Tekiyou(ByRef PO_ImpData As DataRow,
-                                            ByRef PO_HdStruct As PurchaseClasses.PurchaseHeader,
-                                            ByRef PO_BdStruct As PurchaseClasses.PurchaseDetail,
+                                            ByRef PO_HdStruct As CLS_D31_Sir.gtypSirHd,
+                                            ByRef PO_BdStruct As CLS_D31_Sir.gtypSirBd,
                                             ByVal PI_BodySeq As Integer,
                                             ByRef PO_ErrMsg As String) As Integer
 
@@ -613,7 +613,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示
-            PO_BdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
+            PO_BdStruct.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
 
             ' Memo lines carry no amounts and do no tax lookup, so this returns 0, or -255 on an

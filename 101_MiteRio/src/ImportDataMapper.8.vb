@@ -13,7 +13,7 @@ Partial Module ImportDataMapper
     '
     '*********************************************************************************
     Private Function UpdateSirStruct( _
-        ByRef PO_HdStruct As PurchaseClasses.PurchaseHeader, _
+        ByRef PO_HdStruct As CLS_D31_Sir.gtypSirHd, _
         ByVal PI_Sirsk As CLS_M42_Sirsk.gtypSirsk, ByVal PI_MaxBodySeq As Integer, _
         ByRef PO_ErrMsg As String) As Integer
 
@@ -21,7 +21,7 @@ Partial Module ImportDataMapper
         UpdateSirStruct = -255    'Return値の初期値をセット
 
         Dim e As Integer = 0
-        Dim tBdStruct As New PurchaseClasses.PurchaseDetail
+        Dim tBdStruct As New CLS_D31_Sir.gtypSirBd
         Dim BeanProcFl As Boolean = False                                                        'True = アコーディオン計算を行った
         Dim Kaz_CD As String = ""
         Dim TourokubiYms As String = ""
@@ -204,7 +204,7 @@ Partial Module ImportDataMapper
                             tBdStruct.KAIK_IKKATUZEI = syouhizeiArray(TaxIdx).Kake_IKKATUZEI
                             tBdStruct.MIHA_IKKATUZEI = syouhizeiArray(TaxIdx).Syokeihi_IKKATUZEI
                             tBdStruct.INPMAN = FK01.gstrInpMan
-                            tBdStruct.KousinSiji = PurchaseClasses.SlipUpdateKind.Add
+                            tBdStruct.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
                             PO_HdStruct.Bd.Add(tBdStruct)
                             PI_MaxBodySeq += 1
                             MeiLineNo += 1
@@ -245,7 +245,7 @@ Partial Module ImportDataMapper
                             UtiB_Miha_Ikkatuzei += PO_HdStruct.Bd(i).MIHA_IKKATUZEI
                     End Select
                 Next
-                PO_HdStruct.AutoMake_KesaiYoteiData = PurchaseClasses.enmAutoMakeKesaiYotei.ReMake
+                PO_HdStruct.AutoMake_KesaiYoteiData = CLS_D31_Sir.enmAutoMakeKesaiYotei.ReMake
                 PO_HdStruct.GokeiKin_for_KesaiYoteiData = GokeiKin
                 PO_HdStruct.UtiKaikKin_for_KesaiYoteiData = UtiA_Kaik_Ikkatuzei
                 PO_HdStruct.UtiMihaKin_for_KesaiYoteiData = UtiB_Miha_Ikkatuzei
@@ -272,7 +272,7 @@ Partial Module ImportDataMapper
                     Exit Function               'ERR:
                 End If
             Else
-                PO_HdStruct.AutoMake_KesaiYoteiData = PurchaseClasses.enmAutoMakeKesaiYotei.DeleteOnly
+                PO_HdStruct.AutoMake_KesaiYoteiData = CLS_D31_Sir.enmAutoMakeKesaiYotei.DeleteOnly
                 PO_HdStruct.GokeiKin_for_KesaiYoteiData = 0
                 PO_HdStruct.KaisyuMstRec.Initialize()
             End If
@@ -546,7 +546,7 @@ AddTo_Fin:
     '           PO_KaikIkkatuzei = 掛計分の一括消費税
     '           PO_MihaIkkatuzei = 諸経費分の一括消費税
     '*********************************************************************************
-    Private Sub Calc_Kaik_Miha_Ikkatuzei(ByRef PI_HdStruct As PurchaseClasses.PurchaseHeader, _
+    Private Sub Calc_Kaik_Miha_Ikkatuzei(ByRef PI_HdStruct As CLS_D31_Sir.gtypSirHd, _
             ByVal PI_Ikkatuzei As Decimal, ByRef PO_KaikIkkatuzei As Decimal, ByRef PO_MihaIkkatuzei As Decimal)
 
         ' Splits a lump-sum tax between credit lines (110–113) and expense lines (114).

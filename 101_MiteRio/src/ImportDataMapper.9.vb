@@ -78,7 +78,7 @@ Module ImportDataMapper
             ' timestamp.
             SvrTime = FK01.gcnnMain.GetSvrTime(False)
 
-            Dim lstSirHd As New List(Of PurchaseClasses.PurchaseHeader)
+            Dim lstSirHd As New List(Of CLS_D31_Sir.gtypSirHd)
 
             '削除データ（伝票単位）の取得
             intRet = SlipImportHelpers.g_clsSir.GetDenpyoLst(lstSirHd, PO_ErrMsg, False)

@@ -10,7 +10,7 @@ Partial Module ImportDataMapper
     '噛み込み処理用
     Private m_ImpDataErrLst As New List(Of typImpErr)       '未処理リスト
     Private m_ImpDataErrLst_Den As New List(Of typImpErr_Den)       '未処理リスト
-    Private _purchaseHeaderList As New List(Of PurchaseClasses.PurchaseHeader)       '仕入データリスト（ヘッダー部）
+    Private _purchaseHeaderList As New List(Of CLS_D31_Sir.gtypSirHd)       '仕入データリスト（ヘッダー部）
     Private m_ImpErrLst As New List(Of typImpErr)       'エラーメッセージリスト
     Private _importWarnings As New List(Of typImpErr)       '警告メッセージリスト
 

@@ -283,8 +283,8 @@ Partial Module OrderImportModule
         MakeJyuLst = C_ERROR
         Dim intRtn As Integer
 
-        Dim JyuHd As New OrderData.OrderHeader
-        Dim JyuBd As New OrderData.OrderDetail
+        Dim JyuHd As New CLS_D06_Jyu.gtypJyuHd
+        Dim JyuBd As New CLS_D06_Jyu.gtypJyuBd
         Dim wkImp_Key As String = ""    'ImportDataから伝票キー取得
         Dim wkRn As Integer = 1         '明細連番のワーク
 

@@ -18,7 +18,7 @@ Partial Module OrderImportModule
     '
     '能書き  :
     '********************************************************************************
-    Private Function SetJyuStructForAdd(ByVal PI_ImpData As DataRow, ByRef PO_HdStruct As OrderData.OrderHeader, ByRef PO_ErrMsg As String) As Integer
+    Private Function SetJyuStructForAdd(ByVal PI_ImpData As DataRow, ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, ByRef PO_ErrMsg As String) As Integer
         ' Stays -255 only when an exception is caught. The caller then gets neither 0 nor -50, and
         ' PO_ErrMsg holds the exception text.
         Dim sRtn As Integer = -255
@@ -115,7 +115,7 @@ Partial Module OrderImportModule
                 End If
                 PO_HdStruct.CNTER_Tok = -1                            'カウンター登録フラグ
 
-                PO_HdStruct.KousinSiji = OrderData.UpdateInstruction.Add                         '更新指示
+                PO_HdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add                         '更新指示
             End If
             If Fl_Error = True Then
                 sRtn = -50                    'エラーあり
@@ -148,8 +148,8 @@ Partial Module OrderImportModule
     '能書き  :
     '********************************************************************************
     Private Function SetJyuBdStructForAdd(ByRef PO_ImpData As DataRow _
-                                            , ByRef PO_HdStruct As OrderData.OrderHeader _
-                                            , ByRef PO_BdStruct As OrderData.OrderDetail _
+                                            , ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd _
+                                            , ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd _
                                             , ByVal PI_BodySeq As Integer _
                                             , ByRef PO_ErrMsg As String) As Integer
 
@@ -405,7 +405,7 @@ Partial Module OrderImportModule
             End If
 
             PO_BdStruct.INPMAN = gstrInpMan                         '入力者コード
-            PO_BdStruct.KousinSiji = OrderData.UpdateInstruction.Add                         '更新指示
+            PO_BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add                         '更新指示
 
             ' Any logged calculation failure makes the result -50. The line is still fully built
             ' and returned for import.

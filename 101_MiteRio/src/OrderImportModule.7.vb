@@ -24,8 +24,8 @@ Partial Module OrderImportModule
 	'         0以外：エラーコード
 	'----------------------------------------------------------------------
 	Private Function SetJyuBdStructForAdd_Nebiki(ByRef PO_ImpData As DataRow, _
-												  ByRef PO_HdStruct As OrderData.OrderHeader, _
-												  ByRef PO_BdStruct As OrderData.OrderDetail, _
+												  ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+												  ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, _
 												  ByVal PI_BodySeq As Integer, _
 												  ByRef PO_ErrMsg As String) As Integer
 
@@ -211,7 +211,7 @@ Partial Module OrderImportModule
 			PO_BdStruct.INPMAN = gstrInpMan
 
 			'更新指示
-			PO_BdStruct.KousinSiji = OrderData.UpdateInstruction.Add
+			PO_BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
 
 			' -50 means at least one calculation failed and its message is in m_ImpErrLst. The
@@ -247,8 +247,8 @@ Partial Module OrderImportModule
 	'         0以外：エラーコード
 	'----------------------------------------------------------------------
 	Private Function SetJyuBdStructForAdd_Keihi(ByRef PO_ImpData As DataRow, _
-												  ByRef PO_HdStruct As OrderData.OrderHeader, _
-												  ByRef PO_BdStruct As OrderData.OrderDetail, _
+												  ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+												  ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, _
 												  ByVal PI_BodySeq As Integer, _
 												  ByRef PO_ErrMsg As String) As Integer
 
@@ -407,7 +407,7 @@ Partial Module OrderImportModule
 			PO_BdStruct.INPMAN = gstrInpMan
 
 			'更新指示
-			PO_BdStruct.KousinSiji = OrderData.UpdateInstruction.Add
+			PO_BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
 
 			If blnErr = True Then
@@ -433,8 +433,8 @@ Partial Module OrderImportModule
 	''' field is 0. The only non-zero return is from a caught exception.
 	''' </summary>
 	Private Function SetJyuBdStructForAdd_Tekiyou(ByRef PO_ImpData As DataRow, _
-												  ByRef PO_HdStruct As OrderData.OrderHeader, _
-												  ByRef PO_BdStruct As OrderData.OrderDetail, _
+												  ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
+												  ByRef PO_BdStruct As CLS_D06_Jyu.gtypJyuBd, _
 												  ByVal PI_BodySeq As Integer, _
 												  ByRef PO_ErrMsg As String) As Integer
 
@@ -542,7 +542,7 @@ Partial Module OrderImportModule
 			PO_BdStruct.INPMAN = gstrInpMan
 
 			'更新指示
-			PO_BdStruct.KousinSiji = OrderData.UpdateInstruction.Add
+			PO_BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
 			RET = 0
 
@@ -563,13 +563,13 @@ Partial Module OrderImportModule
 	'----------------------------------------------------------------------
 	' ビジネスロジック層 (PO_HdStruct) の集計項目を更新する 
 	'----------------------------------------------------------------------
-	Private Function UpdateJyuStruct(ByRef PO_HdStruct As OrderData.OrderHeader, _
+	Private Function UpdateJyuStruct(ByRef PO_HdStruct As CLS_D06_Jyu.gtypJyuHd, _
 									  ByVal PI_Toksk As CLS_M32_Toksk.gtypToksk, _
 								   ByVal PI_MaxBodySeq As Integer, _
 								   ByRef PO_ErrMsg As String) As Integer
 
 		Dim RET As Integer = -255
-		Dim BdStruct As OrderData.OrderDetail = Nothing
+		Dim BdStruct As CLS_D06_Jyu.gtypJyuBd = Nothing
 		Dim IsDataUpdated As Boolean = False
 		Dim denKuCd As String = ""
 		' Tax lines are numbered upward from gunyTAX_LAST_LINE_NO, not after the imported lines,
@@ -691,7 +691,7 @@ Partial Module OrderImportModule
 							' keep the values Initialize gave them.
 							BdStruct.IKKATUZEI = TotalByZeirit.IKKATUZEI
 							BdStruct.INPMAN = gstrInpMan
-							BdStruct.KousinSiji = OrderData.UpdateInstruction.Add
+							BdStruct.KousinSiji = CLS_D06_Jyu.enmKouSiji.Add
 
 							PO_HdStruct.Bd.Add(BdStruct)
 

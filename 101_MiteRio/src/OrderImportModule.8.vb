@@ -156,7 +156,7 @@ Partial Module OrderImportModule
                     End If
 
                     '削除対象データ取得
-                    Dim lstJyuHd As New List(Of OrderData.OrderHeader)
+                    Dim lstJyuHd As New List(Of CLS_D06_Jyu.gtypJyuHd)
                     Ret = SlipImportHelpers.g_clsJyu.GetDenpyoLst(lstJyuHd, PO_ErrMsg, True)
                     Select Case Ret
                         ' Found targets; fall through to the cancel check and the transaction.

@@ -20,7 +20,7 @@ Partial Module OrderImportModule
     ''' </summary>
     Private m_ImpDataErrLst_Den As New List(Of SlipImportHelpers.typImpErr_Den) '取込レイアウト不一致リスト（伝票単位・IMPORT_ERR登録用）
 
-    Private _orderHeaders As New List(Of OrderData.OrderHeader)    '受注ヘッダリスト
+    Private _orderHeaders As New List(Of CLS_D06_Jyu.gtypJyuHd)    '受注ヘッダリスト
 
     ''' <summary>
     ''' Errors collected here are written to PI_ErrLogFullPath. When the list is not empty, the run

@@ -58,7 +58,7 @@ Module BalanceRollover
         ' PO_ErrMsg set by the failing step.
         SetSeqskZan = -255
         Dim strSimeYmd As String
-        Dim udeSeqskZan As CLS_M32_Toksk.CustomerBalance
+        Dim udeSeqskZan As CLS_M32_Toksk.gtypSeqskZan
         Dim strNow As String = ""
 
         Dim dsUriZan As New DataSet
@@ -74,32 +74,32 @@ Module BalanceRollover
             intRet = GetSimeYmd_Seq(lstSimeYmd, PO_ErrMsg)
             If intRet <> 0 Then Exit Try
 
-            Dim udeLstSeqskZan As New List(Of CLS_M32_Toksk.CustomerBalance)
+            Dim udeLstSeqskZan As New List(Of CLS_M32_Toksk.gtypSeqskZan)
             For i As Integer = 0 To lstSimeYmd.Count - 1
                 strSimeYmd = lstSimeYmd(i).SIME_YMD
 
                 ' The query conditions are shared module state, so they are reset before each
                 ' customer. From and To hold the same code to limit the query to that one
                 ' customer.
-                ReceivableQuery.gusrFK26_Joken.Initialize()
-                ReceivableQuery.gusrFK26_Joken.PgId = "C30"
-                ReceivableQuery.gusrFK26_Joken.SimeYmd = strSimeYmd
-                ReceivableQuery.gusrFK26_Joken.SeqskCdFr = lstSimeYmd(i).CustomerCode
-                ReceivableQuery.gusrFK26_Joken.SeqskCdTo = lstSimeYmd(i).CustomerCode
-                intRet = ReceivableQuery.FK26_GetData_Seqsk(PO_ErrMsg)
+                FK26.gusrFK26_Joken.Initialize()
+                FK26.gusrFK26_Joken.PgId = "C30"
+                FK26.gusrFK26_Joken.SimeYmd = strSimeYmd
+                FK26.gusrFK26_Joken.SeqskCdFr = lstSimeYmd(i).CustomerCode
+                FK26.gusrFK26_Joken.SeqskCdTo = lstSimeYmd(i).CustomerCode
+                intRet = FK26.FK26_GetData_Seqsk(PO_ErrMsg)
                 ' Only a negative result aborts. Zero or positive results continue, and an empty
                 ' table adds nothing.
                 If intRet < 0 Then Exit Try
-                If ReceivableQuery.gdtFK26_Seqsk.Rows.Count >= 1 Then
-                    For j As Integer = 0 To ReceivableQuery.gdtFK26_Seqsk.Rows.Count - 1
+                If FK26.SummaryTable.Rows.Count >= 1 Then
+                    For j As Integer = 0 To FK26.SummaryTable.Rows.Count - 1
                         udeSeqskZan.Initialize()
                         ' Each row becomes one entry with both dates set to the closing date.
                         ' KONZAN sets the billing balance, and the receivable amount is filled in
                         ' after the per-invoice step.
-                        udeSeqskZan.CD = CStr(ReceivableQuery.gdtFK26_Seqsk.Rows(j).Item("SEQSK_CD")).Trim()
+                        udeSeqskZan.CD = CStr(FK26.SummaryTable.Rows(j).Item("SEQSK_CD")).Trim()
                         udeSeqskZan.ST_URZN_YMD = strSimeYmd
                         udeSeqskZan.ST_SEZN_YMD = strSimeYmd
-                        udeSeqskZan.ST_SEZN_KIN = ReceivableQuery.gdtFK26_Seqsk.Rows(j).Item("KONZAN")
+                        udeSeqskZan.ST_SEZN_KIN = FK26.SummaryTable.Rows(j).Item("KONZAN")
                         udeLstSeqskZan.Add(udeSeqskZan)
                     Next
                 End If
@@ -244,7 +244,7 @@ Module BalanceRollover
     Public Function SetSihskZan(ByRef PO_ErrMsg As String) As Integer
         SetSihskZan = -255
         Dim strSimeYmd As String
-        Dim udeSihskZan As CLS_M42_Sirsk.SupplierBalance
+        Dim udeSihskZan As CLS_M42_Sirsk.gtypSihskZan
         Dim strNow As String = ""
 
         Dim dsKaiKakeM As New DataSet
@@ -260,24 +260,24 @@ Module BalanceRollover
             intRet = GetSimeYmd_Sih(lstSimeYmd, PO_ErrMsg)
             If intRet <> 0 Then Exit Try
 
-            Dim udeLstSihskZan As New List(Of CLS_M42_Sirsk.SupplierBalance)
+            Dim udeLstSihskZan As New List(Of CLS_M42_Sirsk.gtypSihskZan)
             For i As Integer = 0 To lstSimeYmd.Count - 1
                 strSimeYmd = lstSimeYmd(i).SIME_YMD
 
                 MDL_FK26_SIHA.gusrFK26_Joken.Initialize()
-                MDL_FK26_SIHA.gusrFK26_Joken.PgId = "C30"
+                MDL_FK26_SIHA.gusrFK26_Joken.ProgramId = "C30"
                 MDL_FK26_SIHA.gusrFK26_Joken.SimeYmd = strSimeYmd
-                MDL_FK26_SIHA.gusrFK26_Joken.SihskCdFr = lstSimeYmd(i).SupplierCode
-                MDL_FK26_SIHA.gusrFK26_Joken.SihskCdTo = lstSimeYmd(i).SupplierCode
+                MDL_FK26_SIHA.gusrFK26_Joken.SupplierCodeFrom = lstSimeYmd(i).SupplierCode
+                MDL_FK26_SIHA.gusrFK26_Joken.SupplierCodeTo = lstSimeYmd(i).SupplierCode
                 intRet = MDL_FK26_SIHA.FK26_GetData_Sihsk(PO_ErrMsg)
                 If intRet < 0 Then Exit Try
-                If MDL_FK26_SIHA.gdtFK26_Sihsk.Rows.Count >= 1 Then
-                    For j As Integer = 0 To MDL_FK26_SIHA.gdtFK26_Sihsk.Rows.Count - 1
+                If MDL_FK26_SIHA.SupplierBalances.Rows.Count >= 1 Then
+                    For j As Integer = 0 To MDL_FK26_SIHA.SupplierBalances.Rows.Count - 1
                         udeSihskZan.Initialize()
-                        udeSihskZan.CD = CStr(MDL_FK26_SIHA.gdtFK26_Sihsk.Rows(j).Item("SIHSK_CD")).Trim()
+                        udeSihskZan.CD = CStr(MDL_FK26_SIHA.SupplierBalances.Rows(j).Item("SIHSK_CD")).Trim()
                         udeSihskZan.ST_KAZN_YMD = strSimeYmd
                         udeSihskZan.ST_SHZN_YMD = strSimeYmd
-                        udeSihskZan.ST_SHZN_KIN = MDL_FK26_SIHA.gdtFK26_Sihsk.Rows(j).Item("KONZAN")
+                        udeSihskZan.ST_SHZN_KIN = MDL_FK26_SIHA.SupplierBalances.Rows(j).Item("KONZAN")
                         udeLstSihskZan.Add(udeSihskZan)
                     Next
                 End If
@@ -423,7 +423,7 @@ Module BalanceRollover
             strSQL.AppendLine("0 AS KIN ")
             strSQL.AppendLine("FROM M32_TOKSK ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("SIME_TYPE = " & CLS_M32_Toksk.enmTokskType.Tudo & " AND KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
+            strSQL.AppendLine("SIME_TYPE = " & FKDef.genmSimeType.Tudo & " AND KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
 
             strSQL.AppendLine("UNION ALL ")
 
@@ -438,7 +438,7 @@ Module BalanceRollover
             strSQL.AppendLine("M32.KAISYA_CD = R12.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("R12.SEIQ_YMD <= '" & EscapeSql(Com06_DDto99(m_DelSetlYmd)) & "' AND ")
-            strSQL.AppendLine("M32.SIME_TYPE = " & CLS_M32_Toksk.enmTokskType.Tudo & " AND R12.KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
+            strSQL.AppendLine("M32.SIME_TYPE = " & FKDef.genmSimeType.Tudo & " AND R12.KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
             strSQL.AppendLine("GROUP BY  ")
             strSQL.AppendLine("R12.SEQSK_CD ")
 
@@ -707,7 +707,7 @@ Module BalanceRollover
             strSQL.AppendLine("0 AS KIN ")
             strSQL.AppendLine("FROM M42_SIRSK ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("SIME_TYPE = " & CLS_M42_Sirsk.enmSirskType.Tudo & " AND KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
+            strSQL.AppendLine("SIME_TYPE = " & FKDef.genmSimeType.Tudo & " AND KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
 
             strSQL.AppendLine("UNION ALL ")
 
@@ -720,7 +720,7 @@ Module BalanceRollover
             strSQL.AppendLine("M42.KAISYA_CD = R22.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("R22.SIH_SIMYMD <= '" & EscapeSql(Com06_DDto99(m_DelSetlYmd)) & "' AND ")
-            strSQL.AppendLine("M42.SIME_TYPE = " & CLS_M42_Sirsk.enmSirskType.Tudo & " AND R22.KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
+            strSQL.AppendLine("M42.SIME_TYPE = " & FKDef.genmSimeType.Tudo & " AND R22.KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
             strSQL.AppendLine("GROUP BY  ")
             strSQL.AppendLine("R22.SIHSK_CD ")
 
@@ -1001,7 +1001,7 @@ Module BalanceRollover
             strSQL.AppendLine("R12.SEIQ_YMD <= '" & EscapeSql(Com06_DDto99(m_DelSetlYmd)) & "' AND  ")
             ' Because this test on M32 sits in WHERE, invoices whose TOKSK_CD has no M32_TOKSK row
             ' are left out.
-            strSQL.AppendLine("M32.SIME_TYPE <> " & CLS_M32_Toksk.enmTokskType.Tudo & " AND ")
+            strSQL.AppendLine("M32.SIME_TYPE <> " & FKDef.genmSimeType.Tudo & " AND ")
             strSQL.AppendLine("R12.KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
             strSQL.AppendLine("GROUP BY  ")
             strSQL.AppendLine("R12.SEQSK_CD ")
@@ -1076,7 +1076,7 @@ Module BalanceRollover
             strSQL.AppendLine("M42.KAISYA_CD = R22.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("R22.SIH_SIMYMD <= '" & EscapeSql(Com06_DDto99(m_DelSetlYmd)) & "' AND  ")
-            strSQL.AppendLine("M42.SIME_TYPE <> " & CLS_M42_Sirsk.enmSirskType.Tudo & " AND ")
+            strSQL.AppendLine("M42.SIME_TYPE <> " & FKDef.genmSimeType.Tudo & " AND ")
             strSQL.AppendLine("R22.KAISYA_CD ='" & EscapeSql(gstrKaiCd) & "' ")
             strSQL.AppendLine("GROUP BY  ")
             strSQL.AppendLine("R22.SIHSK_CD ")

@@ -739,7 +739,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("HD.SIME_YMD <= ZAN.ST_SEZN_YMD AND  ")
 
             '2020/03/03 在庫確定日=nyTaxとした時、入荷日、引渡日で締をみるように修正
-            If FK01.gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' The cutoff here passes through Com06_DDto99, while the quote, stock and
                 ' production listings compare m_DelSetlYmd as it stands.
                 strSQL.AppendLine("HD.HAIT_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
@@ -932,7 +932,7 @@ Module DenpyoDeleter
             strSQL.AppendLine("HD.SIME_YMD <= ZAN.ST_SHZN_YMD AND  ")
 
             '2020/03/03 在庫確定日=nyTaxとした時、入荷日、引渡日で締をみるように修正
-            If FK01.gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
+            If FK01.gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 strSQL.AppendLine("HD.HAIT_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
             Else
                 strSQL.AppendLine("HD.DEN_YMD <= '" & EscapeSql(Com06.Com06_DDto99(m_DelSetlYmd)) & "' ")
@@ -1116,7 +1116,7 @@ Module DenpyoDeleter
             '登録伝票
             strSQL.AppendLine("SELECT * FROM D61_PRD_HD  ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdStt.Touroku & " AND ")
+            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdState.Mi & " AND ")
             strSQL.AppendLine("DEN_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
             strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
@@ -1126,7 +1126,7 @@ Module DenpyoDeleter
             '製造中伝票
             strSQL.AppendLine("SELECT * FROM D61_PRD_HD  ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdStt.Seizou & " AND ")
+            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdState.Start & " AND ")
             strSQL.AppendLine("START_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
             strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 
@@ -1134,7 +1134,7 @@ Module DenpyoDeleter
             '完成伝票
             strSQL.AppendLine("SELECT * FROM D61_PRD_HD  ")
             strSQL.AppendLine("WHERE  ")
-            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdStt.Kansei & " AND ")
+            strSQL.AppendLine("PRD_STATE = " & FKDef.genmPrdState.Finish & " AND ")
             strSQL.AppendLine("END_YMD <= '" & EscapeSql(m_DelSetlYmd) & "' AND  ")
             strSQL.AppendLine("KAISYA_CD = '" & EscapeSql(FK01.gstrKaiCd) & "' ")
 

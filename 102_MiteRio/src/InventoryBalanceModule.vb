@@ -128,7 +128,7 @@ Module InventoryBalanceModule
             ' This WHERE test on the left-joined M52 makes items with no M52_HIN row drop out,
             ' because NULL <> x is not true. JIKA_KISYA items are also left out.
             SQL.AppendLine("M52.TANA_HOU <> " & genmTanaHou.JIKA_KISYA & " AND ")
-            If gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' Both bounds are inclusive. When gunyZAIKO_KAISI_YMD holds the stored start date,
                 ' the opening rows from the last run are dated on it and are included here.
                 SQL.AppendLine("R31.INOUT_YMD >= '" & gunyZAIKO_KAISI_YMD & "' AND ")
@@ -190,11 +190,11 @@ Module InventoryBalanceModule
             SQL.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
             SQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            SQL.AppendLine(" DN.TANKA_UPD_FL = " & genmTankaUpdFl.UPD & " AND")
+            SQL.AppendLine(" DN.TANKA_UPD_FL = " & genmTankaUpdFl.Kousin & " AND")
             SQL.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine(" INNER JOIN WC30_ZAIKO AS WK ON ")
-            ' Only items valued by SYTEN get a last purchase date.
-            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.SYTEN & " AND")
+            ' Only items valued by LastSir get a last purchase date.
+            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.LastSir & " AND")
             SQL.AppendLine(" WK.HIN_CD = SB.HIN_CD AND WK.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine("WHERE")
             SQL.AppendLine(" SH.DEN_YMD <= '" & m_DelSetlYmd & "' AND")
@@ -250,10 +250,10 @@ Module InventoryBalanceModule
             SQL.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
             SQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            SQL.AppendLine(" DN.TANKA_UPD_FL = " & genmTankaUpdFl.UPD & " AND")
+            SQL.AppendLine(" DN.TANKA_UPD_FL = " & genmTankaUpdFl.Kousin & " AND")
             SQL.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine(" INNER JOIN WC30_ZAIKO AS WK ON ")
-            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.SYTEN & " AND")
+            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.LastSir & " AND")
             ' Only items that got a date in MakeWK_LsrSirYmd take part. A NULL date also fails
             ' this test.
             SQL.AppendLine(" RTRIM(WK.LSR_SIR_YMD) <> '' AND")
@@ -311,10 +311,10 @@ Module InventoryBalanceModule
             SQL.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
             SQL.AppendLine(" SH.DATA_NO = SB.DATA_NO AND SH.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            SQL.AppendLine(" DN.TANKA_UPD_FL = " & genmTankaUpdFl.UPD & " AND")
+            SQL.AppendLine(" DN.TANKA_UPD_FL = " & genmTankaUpdFl.Kousin & " AND")
             SQL.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine(" INNER JOIN WC30_ZAIKO AS WK ON ")
-            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.SYTEN & " AND")
+            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.LastSir & " AND")
             SQL.AppendLine(" RTRIM(WK.LSR_DATA_NO) <> 0 AND")
             SQL.AppendLine(" WK.LSR_DATA_NO = SB.DATA_NO AND")
             SQL.AppendLine(" WK.HIN_CD = SB.HIN_CD AND WK.KAISYA_CD = SB.KAISYA_CD ")
@@ -388,7 +388,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("  SH.DATA_NO = SB.DATA_NO AND ")
             SQL.AppendLine("  SH.KAISYA_CD = SB.KAISYA_CD ")
             SQL.AppendLine("WHERE")
-            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.SYTEN & " AND")
+            SQL.AppendLine(" WK.TANA_HOU = " & genmTanaHou.LastSir & " AND")
             SQL.AppendLine(" WK.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             If gcnnMain.RunSql(SQL.ToString, 0) <> 0 Then
@@ -420,10 +420,10 @@ Module InventoryBalanceModule
             SQL.AppendLine("WHEN 'P' THEN ")
             SQL.AppendLine("	( ")
             SQL.AppendLine("	CASE TANA_HOU ")
-            SQL.AppendLine("	WHEN " & genmTanaHou.GENKA & "  THEN HGEN_TNK_NUKI ")
-            SQL.AppendLine("	WHEN " & genmTanaHou.KINGAKU & "  THEN ZAIKO_TNK_NUKI ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.StandardCost & "  THEN HGEN_TNK_NUKI ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.ZaikoTnk & "  THEN ZAIKO_TNK_NUKI ")
             ' A last purchase price of 0 falls back to the item's HSIR_TNK_NUKI.
-            SQL.AppendLine("	WHEN " & genmTanaHou.SYTEN & "  THEN CASE LSR_TANKA WHEN 0 THEN HSIR_TNK_NUKI ELSE LSR_TANKA END ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.LastSir & "  THEN CASE LSR_TANKA WHEN 0 THEN HSIR_TNK_NUKI ELSE LSR_TANKA END ")
             ' A TANA_HOU value not listed here leaves TANKA NULL.
             SQL.AppendLine("	WHEN " & genmTanaHou.ERR_ & " THEN 0 ")
             SQL.AppendLine("	END ")
@@ -431,9 +431,9 @@ Module InventoryBalanceModule
             SQL.AppendLine("ELSE ")
             SQL.AppendLine("	( ")
             SQL.AppendLine("	CASE TANA_HOU ")
-            SQL.AppendLine("	WHEN " & genmTanaHou.GENKA & "  THEN HGEN_JUR_TNK_NUKI ")
-            SQL.AppendLine("	WHEN " & genmTanaHou.KINGAKU & "  THEN ZAIKO_JUR_TNK_NUKI ")
-            SQL.AppendLine("	WHEN " & genmTanaHou.SYTEN & "  THEN CASE LSR_JUR_TANKA WHEN 0 THEN HSIR_JUR_TNK_NUKI ELSE LSR_JUR_TANKA END ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.StandardCost & "  THEN HGEN_JUR_TNK_NUKI ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.ZaikoTnk & "  THEN ZAIKO_JUR_TNK_NUKI ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.LastSir & "  THEN CASE LSR_JUR_TANKA WHEN 0 THEN HSIR_JUR_TNK_NUKI ELSE LSR_JUR_TANKA END ")
             SQL.AppendLine("	WHEN " & genmTanaHou.ERR_ & " THEN 0 ")
             SQL.AppendLine("	END ")
             SQL.AppendLine("	) ")
@@ -567,7 +567,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("M52.HIN_CD = R31.HIN_CD AND  ")
             SQL.AppendLine("M52.KAISYA_CD = R31.KAISYA_CD ")
             SQL.AppendLine("WHERE  ")
-            If gunyZAIKO_KJN = FKDef.StockBasisKind.HaitYmd Then
+            If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 SQL.AppendLine("R31.INOUT_YMD >= '" & gunyZAIKO_KAISI_YMD & "' AND ")
                 SQL.AppendLine("R31.INOUT_YMD <= '" & m_DelSetlYmd & "' AND  ")
             Else
@@ -894,11 +894,11 @@ Module InventoryBalanceModule
                 SQL.AppendLine("D32.HIN_CD = M52.HIN_CD AND ")
                 SQL.AppendLine("D32.KAISYA_CD = M52.KAISYA_CD ")
                 SQL.AppendLine("WHERE  ")
-                SQL.AppendLine("M52.TANA_HOU = " & genmTanaHou.SYTEN & " AND  ")
+                SQL.AppendLine("M52.TANA_HOU = " & genmTanaHou.LastSir & " AND  ")
                 SQL.AppendLine("M52.KAISYA_CD ='" & gstrKaiCd & "' ")
                 SQL.AppendLine(") AS A ")
                 SQL.AppendLine("WHERE  ")
-                ' Only SYTEN items with no D32_SIR_BD line at all are candidates.
+                ' Only LastSir items with no D32_SIR_BD line at all are candidates.
                 SQL.AppendLine("A.D32_HIN_CD IS NULL ")
                 SQL.AppendLine(") AS M ")
                 SQL.AppendLine("LEFT JOIN ")

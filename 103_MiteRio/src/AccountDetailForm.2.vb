@@ -442,7 +442,7 @@ Partial Public Class AccountDetailForm
             txtKariJigyo.GotFocus, txtTekiyou.GotFocus, txtKariZeiKeisan.GotFocus, txtKariZei.GotFocus, txtKasiZeiKeisan.GotFocus, txtKasiZei.GotFocus, _
             chkKariBunFl.GotFocus, DebitAccountCodeText.GotFocus, txtKariBunKmkCd1.GotFocus, txtKariBmnCd.GotFocus, txtKariBunKmkCd2.GotFocus, txtKasiBmnCd.GotFocus, _
             CreditSubAccountCode2Text.GotFocus, CreditSubAccountCode1Text.GotFocus, CreditAccountCodeText.GotFocus, chkKasiBunFl.GotFocus, _
-            chkKasiBmnFl.GotFocus, chkKasiHjoFl.GotFocus, txtKasiJigyo.GotFocus, txtKasiZeiKbn.GotFocus, _
+            chkKasiBmnFl.GotFocus, chkKasiHjoFl.GotFocus, CreditBusinessText.GotFocus, txtKasiZeiKbn.GotFocus, _
             txtKasiGak.GotFocus, txtKariZeiKbn.GotFocus, txtKariGak.GotFocus, txtBmnType.GotFocus, _
             cboKasiToriskKbn.GotFocus, cboFusenColor.GotFocus, txtFusenMoji.GotFocus, cboKariToriskKbn.GotFocus
 

@@ -78,65 +78,6 @@ Partial Public Class AccountDetailForm
     ''' </summary>
     Private m_BunKmkSetumei As typBunKmkSetumei
 
-#Region "分割勘定科目の説明文保持情報構造体"
-    ''' <summary>
-    ''' 分割勘定科目の説明文の構造
-    ''' </summary>
-    Private Structure typBunKmkSetumei
-
-        ''' <summary>口座使用フラグ説明文</summary>
-        Dim strKozaFlSetumei As String
-
-        ''' <summary>口座使用時のサブタイトル１（上段）</summary>
-        Dim strKozaSubTitle1 As String
-        ''' <summary>口座使用時のサブタイトル２（下段）</summary>
-        Dim strKozaSubTitle2 As String
-
-        ''' <summary>口座使用時の科目説明文（上段）</summary>
-        Dim strKozaKmkSetumei1 As String
-        ''' <summary>口座使用時の科目説明文（下段）</summary>
-        Dim strKozaKmkSetumei2 As String
-
-
-        ''' <summary>売上分割のフラグ説明文</summary>
-        Dim strUriageFlSetumei As String
-        ''' <summary>売上分割時のサブタイトル１（上段）</summary>
-        Dim strUriageSubTitle1 As String
-        ''' <summary>売上分割時のサブタイトル２（下段）</summary>
-        Dim strUriageSubTitle2 As String
-        ''' <summary>売上分割時の科目説明文（上段）</summary>
-        Dim strUriageKmkSetumei1 As String
-        ''' <summary>売上分割時の科目説明文（下段）</summary>
-        Dim strUriageKmkSetumei2 As String
-
-        ''' <summary>
-        ''' コンストラクタ
-        ''' </summary>
-        Public Sub New(ByVal D As String)
-
-            '口座
-            Me.strKozaFlSetumei = C_BUN_KMK_SETUMEI_KOZA_FL
-            ' A Structure cannot declare a parameterless Sub New, so the String argument exists
-            ' only to select this constructor. An instance made without New(...) leaves every
-            ' field below as Nothing, not these texts.
-            Me.strKozaSubTitle1 = C_BUN_KMK_TITLE_KOZA1
-            Me.strKozaSubTitle2 = C_BUN_KMK_TITLE_KOZA2
-            Me.strKozaKmkSetumei1 = C_BUN_KMK_SETUMEI_KOZA_KMK1
-            Me.strKozaKmkSetumei2 = C_BUN_KMK_SETUMEI_KOZA_KMK2
-
-            '売上分割
-            Me.strUriageFlSetumei = C_BUN_KMK_SETUMEI_URI_FL
-            ' The sales-split fields are filled in the same order as the bank-account fields
-            ' above, so subtitle 1 and text 1 always go to the upper row and subtitle 2 and text 2
-            ' to the lower row in both modes.
-            Me.strUriageSubTitle1 = C_BUN_KMK_TITLE_URI1
-            Me.strUriageSubTitle2 = C_BUN_KMK_TITLE_URI2
-            Me.strUriageKmkSetumei1 = C_BUN_KMK_SETUMEI_URI_KMK1
-            Me.strUriageKmkSetumei2 = C_BUN_KMK_SETUMEI_URI_KMK2
-
-        End Sub
-    End Structure
-#End Region
 
 #End Region
 

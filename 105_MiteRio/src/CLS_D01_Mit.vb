@@ -37,7 +37,7 @@ Public Class CLS_D01_Mit
                                  ByRef PO_ErrMsg As String,
                                  Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
 
-        GetOneDenpyo = C_ERR
+        GetOneDenpyo = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
         Dim strSql As String
@@ -114,7 +114,7 @@ Public Class CLS_D01_Mit
                                  ByRef PO_ErrMsg As String,
                                  Optional ByVal PI_GetHdOnly As Boolean = False) As Integer
 
-        GetDenpyoLst = C_ERR
+        GetDenpyoLst = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
         Dim strSql As String
@@ -561,7 +561,7 @@ Public Class CLS_D01_Mit
     ''' <returns>0:正常  0以外:異常</returns>
     Private Function SetToStructBd(ByRef PI_dr As DataRow, ByRef PO_Struct As gtypMitHd, ByRef PO_ErrMsg As String) As Integer
 
-        SetToStructBd = C_ERR
+        SetToStructBd = C_ERROR
 
         Dim BdStruct As gtypMitBd
 
@@ -659,7 +659,7 @@ Public Class CLS_D01_Mit
                                   ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
                                   ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
 
-        WriteFromList = C_ERR
+        WriteFromList = C_ERROR
 
         Dim intRtn As Integer
         Dim TranStart As Boolean = False
@@ -700,7 +700,7 @@ Public Class CLS_D01_Mit
                     Case enmKouSiji.Upd
                         intRtn = UpdateOneDenpyo(PI_HdList.Item(i), PI_MntYmd, False, PO_ErrMsg)
                         Select Case intRtn
-                            Case C_ERR_BY_OTHER, C_INVAL
+                            Case C_ERR_RETRY_MINUS100, C_ERR_MAXRETRY_MINUS150
                                 WriteFromList = intRtn
                                 Exit Try
                             Case C_NORMAL
@@ -712,7 +712,7 @@ Public Class CLS_D01_Mit
                     Case enmKouSiji.Del
                         intRtn = DeleteOneDenpyo(PI_HdList.Item(i), PI_MntYmd, False, PO_ErrMsg)
                         Select Case intRtn
-                            Case C_ERR_BY_OTHER, C_INVAL
+                            Case C_ERR_RETRY_MINUS100, C_ERR_MAXRETRY_MINUS150
                                 WriteFromList = intRtn
                                 Exit Try
                             Case C_NORMAL
@@ -761,7 +761,7 @@ Public Class CLS_D01_Mit
                                     ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
                                     ByRef PO_ErrMsg As String, ByRef PO_SaiWrnMsg As String) As Integer
 
-        InsertOneDenpyo = C_ERR
+        InsertOneDenpyo = C_ERROR
 
         Dim SaibanData As typSaiban
         Dim TranStart As Boolean = False
@@ -881,7 +881,7 @@ Public Class CLS_D01_Mit
                                     ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
                                     ByRef PO_ErrMsg As String) As Integer
 
-        UpdateOneDenpyo = C_ERR
+        UpdateOneDenpyo = C_ERROR
 
         Dim rtn As Integer
         Dim TranStart As Boolean = False
@@ -916,7 +916,7 @@ Public Class CLS_D01_Mit
             rtn = Lock_D01_MIT_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, PO_ErrMsg, PI_HdStruct.CNTER)
 
             Select Case rtn
-                Case C_ERR_BY_OTHER, C_INVAL
+                Case C_ERR_RETRY_MINUS100, C_ERR_MAXRETRY_MINUS150
                     UpdateOneDenpyo = rtn
                     Exit Try
                 Case C_NORMAL
@@ -1004,7 +1004,7 @@ Public Class CLS_D01_Mit
                                     ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
                                     ByRef PO_ErrMsg As String) As Integer
 
-        DeleteOneDenpyo = C_ERR
+        DeleteOneDenpyo = C_ERROR
 
         Dim rtn As Integer
         Dim TranStart As Boolean = False
@@ -1039,7 +1039,7 @@ Public Class CLS_D01_Mit
             rtn = Lock_D01_MIT_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.MDATA_NO, PO_ErrMsg, PI_HdStruct.CNTER)
 
             Select Case rtn
-                Case C_ERR_BY_OTHER, C_INVAL
+                Case C_ERR_RETRY_MINUS100, C_ERR_MAXRETRY_MINUS150
                     DeleteOneDenpyo = rtn
                     Exit Try
                 Case C_NORMAL
@@ -1111,7 +1111,7 @@ Public Class CLS_D01_Mit
     ''' <returns>0:正常  0以外:異常</returns>
     Public Function Lock_D01_MIT_HD(ByVal PI_KaisyaCd As String, ByVal PI_MDataNo As Integer, ByRef PO_ErrMsg As String, Optional ByVal PI_OldCnter As Integer = -1) As Integer
 
-        Lock_D01_MIT_HD = C_ERR
+        Lock_D01_MIT_HD = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
         Dim strSql As String
@@ -1136,7 +1136,7 @@ Public Class CLS_D01_Mit
                 Case Com01Def.Com01Err.Ok
                     If PI_OldCnter <> -1 Then
                         If (CInt(ds.Tables(0).Rows(0).Item("CNTER")) <> PI_OldCnter) Then
-                            Lock_D01_MIT_HD = C_ERR_BY_OTHER
+                            Lock_D01_MIT_HD = C_ERR_RETRY_MINUS100
                             PO_ErrMsg = "対象の見積データに対して他端末もしくは自端末により更新処理が行われています。" & vbCrLf &
                                         "(見積データヘッダ　データNo[" & PI_MDataNo & "])"
                             Exit Try
@@ -1147,7 +1147,7 @@ Public Class CLS_D01_Mit
                                 "(見積データヘッダ　データNo[" & PI_MDataNo & "])"
                     Exit Try
                 Case Com01Def.Com01Err.Inv
-                    Lock_D01_MIT_HD = C_INVAL
+                    Lock_D01_MIT_HD = C_ERR_MAXRETRY_MINUS150
                     PO_ErrMsg = "対象の見積データは他端末もしくは自端末により削除されています。" & vbCrLf &
                                 "(見積データヘッダ　データNo[" & PI_MDataNo & "])"
                     Exit Try
@@ -1191,7 +1191,7 @@ Public Class CLS_D01_Mit
                     ByVal PI_MntYmd As String,
                     ByRef PO_ErrMsg As String) As Integer
 
-        Insert_D01_MIT_HD = C_ERR
+        Insert_D01_MIT_HD = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
 
@@ -1401,7 +1401,7 @@ Public Class CLS_D01_Mit
     ''' <returns>0:正常  0以外:異常</returns>
     Public Function Update_D01_MIT_HD(ByRef PI_HdStruct As gtypMitHd, ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
-        Update_D01_MIT_HD = C_ERR
+        Update_D01_MIT_HD = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
         Dim iUpdCnt As Integer
@@ -1546,7 +1546,7 @@ Public Class CLS_D01_Mit
     ''' <returns>0:正常  0以外:異常</returns>
     Public Function Delete_D01_MIT_HD(ByVal PI_KaisyaCd As String, ByVal PI_MDataNo As Integer, ByRef PO_ErrMsg As String) As Integer
 
-        Delete_D01_MIT_HD = C_ERR
+        Delete_D01_MIT_HD = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
 
@@ -1600,7 +1600,7 @@ Public Class CLS_D01_Mit
     Public Function Insert_D02_MIT_BD(ByVal PI_KaisyaCd As String, ByVal PI_MDataNo As Integer, ByVal PI_MitNo As String, ByRef PI_BdStruct As gtypMitBd,
                                       ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
-        Insert_D02_MIT_BD = C_ERR
+        Insert_D02_MIT_BD = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
 
@@ -1743,7 +1743,7 @@ Public Class CLS_D01_Mit
     Public Function Update_D02_MIT_BD(ByVal PI_KaisyaCd As String, ByVal PI_MDataNo As Integer, ByVal PI_MitNo As String, ByRef PI_BdStruct As gtypMitBd,
                                       ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
-        Update_D02_MIT_BD = C_ERR
+        Update_D02_MIT_BD = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
         Dim iUpdCnt As Integer
@@ -1843,7 +1843,7 @@ Public Class CLS_D01_Mit
     ''' <returns>0:正常  0以外:異常</returns>
     Public Function Delete_D02_MIT_BD(ByVal PI_KaisyaCd As String, ByVal PI_MDataNo As Integer, ByRef PO_ErrMsg As String, Optional ByVal PI_JMeiSeq As Integer = -1) As Integer
 
-        Delete_D02_MIT_BD = C_ERR
+        Delete_D02_MIT_BD = C_ERROR
 
         Try
 
@@ -1911,7 +1911,7 @@ Public Class CLS_D01_Mit
     Public Function Insert_DR01_MIT_HD_LOG(ByVal PI_KaisyaCd As String, ByVal PI_MDataNo As Integer, ByVal PI_LogKbn As FKDef.genmLogKbn,
                                       ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
-        Insert_DR01_MIT_HD_LOG = C_ERR
+        Insert_DR01_MIT_HD_LOG = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
 
@@ -2100,7 +2100,7 @@ Public Class CLS_D01_Mit
     Public Function Insert_DR02_MIT_BD_LOG_All(ByVal PI_KaisyaCd As String, ByVal PI_MDataNo As Integer, ByVal PI_LogKbn As FKDef.genmLogKbn,
                                       ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
 
-        Insert_DR02_MIT_BD_LOG_All = C_ERR
+        Insert_DR02_MIT_BD_LOG_All = C_ERROR
 
         Dim rtn As Com01Def.Com01Err
 

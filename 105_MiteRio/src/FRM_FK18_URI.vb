@@ -151,13 +151,13 @@ Partial Public Class FRM_FK18_URI
 				DirectCast(.Columns(CInt(colIdx.SUR)).CellType, CurrencyCellType).DecimalPlaces = gKetaSUR_SYOSU_DISP
 				' MyInitialize runs inside the constructor, so m_SansyoInfo.TUKA_CD has to be set
 				' before the form is created. For JPY, amounts show 0 decimals.
-				If (m_SansyoInfo.TUKA_CD = "JPY") Then
+				If (FK18Uri.m_SansyoInfo.TUKA_CD = "JPY") Then
 					DirectCast(.Columns(CInt(colIdx.TANKA)).CellType, CurrencyCellType).DecimalPlaces = gKetaTANKA_SYOSU_DISP
 					DirectCast(.Columns(CInt(colIdx.KIN)).CellType, CurrencyCellType).DecimalPlaces = 0
 				Else
 					' For a foreign currency, the unit-price and amount decimals are read from
 					' gusrFK02_Tuka right after this lookup.
-					Call FK02_Search_Tuka(m_SansyoInfo.TUKA_CD, False, "")
+					Call FK02_Search_Tuka(FK18Uri.m_SansyoInfo.TUKA_CD, False, "")
 					DirectCast(.Columns(CInt(colIdx.TANKA)).CellType, CurrencyCellType).DecimalPlaces = gusrFK02_Tuka.TANKA_KETA
 					DirectCast(.Columns(CInt(colIdx.KIN)).CellType, CurrencyCellType).DecimalPlaces = gusrFK02_Tuka.KIN_KETA
 				End If
@@ -171,7 +171,7 @@ Partial Public Class FRM_FK18_URI
 				.Columns(CInt(colIdx.TOKSK_NM)).Visible = False
 
 				'ラベル設定（通貨コードが「JPY」以外の場合、ヘッダー名称変更）
-				If (m_SansyoInfo.TUKA_CD = "JPY") Then
+				If (FK18Uri.m_SansyoInfo.TUKA_CD = "JPY") Then
 					.Columns(CInt(colIdx.TANKA)).Label = "単価"
 					.Columns(CInt(colIdx.KIN)).Label = "金額"
 				Else
@@ -247,9 +247,9 @@ Partial Public Class FRM_FK18_URI
 			'================================================================================================
 			'取得した参照情報を設定
 			'================================================================================================
-			lblTokskCd.Text = m_SansyoInfo.TOKSK_CD
-			lblHinCd.Text = m_SansyoInfo.HIN_CD
-			lblTukaCd.Text = m_SansyoInfo.TUKA_CD
+			lblTokskCd.Text = FK18Uri.m_SansyoInfo.TOKSK_CD
+			lblHinCd.Text = FK18Uri.m_SansyoInfo.HIN_CD
+			lblTukaCd.Text = FK18Uri.m_SansyoInfo.TUKA_CD
 			'外貨利用しない場合、通貨関連項目を非表示にする
 			If (gunyGAIKOKU_RIYO = 0) Then
 				lblTukaCd_Title.Visible = False
@@ -259,7 +259,7 @@ Partial Public Class FRM_FK18_URI
 			'================================================================================================
 			'得意先名称を取得して設定
 			'================================================================================================
-			If (GetTokskNm(m_SansyoInfo.TOKSK_CD _
+			If (GetTokskNm(FK18Uri.m_SansyoInfo.TOKSK_CD _
 						   , sTokskNm1 _
 						   , sTokskNm2 _
 						   , sErrMsg) <> 0) Then
@@ -273,7 +273,7 @@ Partial Public Class FRM_FK18_URI
 			'================================================================================================
 			'商品名称を取得して設定
 			'================================================================================================
-			If (GetHinNm(m_SansyoInfo.HIN_CD _
+			If (GetHinNm(FK18Uri.m_SansyoInfo.HIN_CD _
 						 , sHinNm1 _
 						 , sHinNm2 _
 						 , sErrMsg) <> 0) Then
@@ -1238,7 +1238,7 @@ Partial Public Class FRM_FK18_URI
 			' This JPY test must agree with the one in MakeSqlRead_UriData and MyInitialize. The
 			' foreign columns are aliased TANKA and KIN so the grid binding and SelectData work
 			' unchanged.
-			If (m_SansyoInfo.TUKA_CD = "JPY") Then
+			If (FK18Uri.m_SansyoInfo.TUKA_CD = "JPY") Then
 				sSQL.AppendLine(" D07.TANKA, ")
 				sSQL.AppendLine(" D07.KIN, ")
 			Else
@@ -1264,10 +1264,10 @@ Partial Public Class FRM_FK18_URI
 			sSQL.AppendLine("WHERE ")
 			' With all customers checked, only the product, currency and company filters remain.
 			If chkAllToksk.Checked = False Then
-				sSQL.AppendLine(" D06.TOKSK_CD = '" & Replace(m_SansyoInfo.TOKSK_CD.Trim, "'", "''") & "' AND ")
+				sSQL.AppendLine(" D06.TOKSK_CD = '" & Replace(FK18Uri.m_SansyoInfo.TOKSK_CD.Trim, "'", "''") & "' AND ")
 			End If
-			sSQL.AppendLine(" D07.HIN_CD = '" & Replace(m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
-			sSQL.AppendLine(" D06.TUKA_CD = '" & Replace(m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
+			sSQL.AppendLine(" D07.HIN_CD = '" & Replace(FK18Uri.m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
+			sSQL.AppendLine(" D06.TUKA_CD = '" & Replace(FK18Uri.m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
 			' Order lines are limited to these three DENKU_CD values; the sales part uses 510, 520
 			' and 530.
 			sSQL.AppendLine(" D07.DENKU_CD IN ('410', '420', '430') AND ")
@@ -1339,7 +1339,7 @@ Partial Public Class FRM_FK18_URI
 			sSQL.AppendLine(" D12.CASE_SUR, ")
 			sSQL.AppendLine(" D12.SUR, ")
 			sSQL.AppendLine(" D12.JUR, ")
-			If (m_SansyoInfo.TUKA_CD = "JPY") Then
+			If (FK18Uri.m_SansyoInfo.TUKA_CD = "JPY") Then
 				sSQL.AppendLine(" D12.TANKA, ")
 				sSQL.AppendLine(" D12.KIN, ")
 			Else
@@ -1364,10 +1364,10 @@ Partial Public Class FRM_FK18_URI
 			'================================================================================================
 			sSQL.AppendLine("WHERE ")
 			If chkAllToksk.Checked = False Then
-				sSQL.AppendLine(" D11.TOKSK_CD = '" & Replace(m_SansyoInfo.TOKSK_CD.Trim, "'", "''") & "' AND ")
+				sSQL.AppendLine(" D11.TOKSK_CD = '" & Replace(FK18Uri.m_SansyoInfo.TOKSK_CD.Trim, "'", "''") & "' AND ")
 			End If
-			sSQL.AppendLine(" D12.HIN_CD = '" & Replace(m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
-			sSQL.AppendLine(" D11.TUKA_CD = '" & Replace(m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
+			sSQL.AppendLine(" D12.HIN_CD = '" & Replace(FK18Uri.m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
+			sSQL.AppendLine(" D11.TUKA_CD = '" & Replace(FK18Uri.m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
 			sSQL.AppendLine(" D12.DENKU_CD IN ('510', '520', '530') AND ")
 			sSQL.AppendLine(" D11.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
@@ -1414,7 +1414,7 @@ Partial Public Class FRM_FK18_URI
 
 			End If
 
-			With m_SansyoInfo
+			With FK18Uri.m_SansyoInfo
 				' IsSelected is set only here. Closing with Esc or the close button leaves
 				' m_SansyoInfo as it was.
 				.IsSelected = True

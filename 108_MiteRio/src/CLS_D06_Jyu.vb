@@ -38,7 +38,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "GetOneDenpyo"
 
-        GetOneDenpyo = Com01Def.C_ERR_SYSTEM_ERR
+        GetOneDenpyo = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -144,7 +144,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "GetDenpyoLst"
 
-        GetDenpyoLst = Com01Def.C_ERR_SYSTEM_ERR
+        GetDenpyoLst = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -823,7 +823,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "SetToStructBd"
 
-        SetToStructBd = Com01Def.C_ERR_SYSTEM_ERR
+        SetToStructBd = Com01Def.C_ERROR
 
         Dim stcBdWork As New gtypJyuBd
 
@@ -957,7 +957,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "WriteFromList"
 
-        WriteFromList = Com01Def.C_ERR_SYSTEM_ERR
+        WriteFromList = Com01Def.C_ERROR
 
         Dim intRv As Integer
 
@@ -1007,7 +1007,7 @@ Public Class CLS_D06_Jyu
 
                             intRv = InsertOneDenpyo(.Item(intIdx), PI_MntYmd, False, PO_ErrMsg, "", PO_SaiWrnMsg)
 
-                            If intRv <> C_ERR_NONE Then
+                            If intRv <> C_NORMAL Then
                                 Exit Function
                             End If
 
@@ -1028,7 +1028,7 @@ Public Class CLS_D06_Jyu
                                     WriteFromList = intRv
                                     Exit Function
 
-                                Case C_ERR_NONE
+                                Case C_NORMAL
                                     '----------------------------
                                     ' 正常
                                     '----------------------------
@@ -1056,7 +1056,7 @@ Public Class CLS_D06_Jyu
                                     WriteFromList = intRv
                                     Exit Function
 
-                                Case C_ERR_NONE
+                                Case C_NORMAL
                                     '----------------------------
                                     ' 正常
                                     '----------------------------
@@ -1081,7 +1081,7 @@ Public Class CLS_D06_Jyu
                 bytTran = False
             End If
 
-            WriteFromList = C_ERR_NONE
+            WriteFromList = C_NORMAL
 
             Exit Function
 
@@ -1131,7 +1131,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "InsertOneDenpyo"
 
-        InsertOneDenpyo = Com01Def.C_ERR_SYSTEM_ERR
+        InsertOneDenpyo = Com01Def.C_ERROR
 
         Dim stcSaiban As New FK01.typSaiban
         Dim intRv As Integer
@@ -1173,7 +1173,7 @@ Public Class CLS_D06_Jyu
                                         stcSaiban.MAX_NO
                                       )
 
-            If intRv <> Com01Def.C_ERR_NONE Then
+            If intRv <> Com01Def.C_NORMAL Then
                 Exit Function
             End If
 
@@ -1210,7 +1210,7 @@ Public Class CLS_D06_Jyu
                         InsertOneDenpyo = intRv
                         Exit Function
 
-                    Case C_ERR_NONE
+                    Case C_NORMAL
                         '----------------------------
                         ' 正常
                         '----------------------------
@@ -1229,7 +1229,7 @@ Public Class CLS_D06_Jyu
                                             PO_ErrMsg
                                           )
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1244,7 +1244,7 @@ Public Class CLS_D06_Jyu
                                         PO_ErrMsg
                                      )
 
-            If intRv <> Com01Def.C_ERR_NONE Then
+            If intRv <> Com01Def.C_NORMAL Then
                 Exit Function
             End If
 
@@ -1262,7 +1262,7 @@ Public Class CLS_D06_Jyu
                                                   PI_HdStruct.Bd(intBDIdx),
                                                   PI_MntYmd, PO_ErrMsg)
 
-                        If intRv <> Com01Def.C_ERR_NONE Then
+                        If intRv <> Com01Def.C_NORMAL Then
                             Exit Function
                         End If
 
@@ -1277,7 +1277,7 @@ Public Class CLS_D06_Jyu
                                                             PO_ErrMsg)
                             End With
 
-                            If intRv <> Com01Def.C_ERR_NONE Then
+                            If intRv <> Com01Def.C_NORMAL Then
                                 Exit Function
                             End If
 
@@ -1298,7 +1298,7 @@ Public Class CLS_D06_Jyu
                                                PI_MntYmd,
                                                PO_ErrMsg)
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1308,7 +1308,7 @@ Public Class CLS_D06_Jyu
                                                    PI_MntYmd,
                                                    PO_ErrMsg)
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1331,7 +1331,7 @@ Public Class CLS_D06_Jyu
                 End If
             End If
 
-            InsertOneDenpyo = C_ERR_NONE
+            InsertOneDenpyo = C_NORMAL
 
             Exit Function
 
@@ -1379,7 +1379,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "UpdateOneDenpyo"
 
-        UpdateOneDenpyo = Com01Def.C_ERR_SYSTEM_ERR
+        UpdateOneDenpyo = Com01Def.C_ERROR
 
         Dim intRv As Integer
 
@@ -1430,7 +1430,7 @@ Public Class CLS_D06_Jyu
                         UpdateOneDenpyo = intRv
                         Exit Function
 
-                    Case C_ERR_NONE
+                    Case C_NORMAL
                         '----------------------------
                         ' 正常
                         '----------------------------
@@ -1449,7 +1449,7 @@ Public Class CLS_D06_Jyu
                                             PO_ErrMsg
                                           )
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1478,7 +1478,7 @@ Public Class CLS_D06_Jyu
                     UpdateOneDenpyo = intRv
                     Exit Function
 
-                Case C_ERR_NONE
+                Case C_NORMAL
                     '----------------------------
                     ' 正常
                     '----------------------------
@@ -1496,7 +1496,7 @@ Public Class CLS_D06_Jyu
                                         PI_MntYmd,
                                         PO_ErrMsg)
 
-            If intRv <> Com01Def.C_ERR_NONE Then
+            If intRv <> Com01Def.C_NORMAL Then
                 Exit Function
             End If
 
@@ -1515,7 +1515,7 @@ Public Class CLS_D06_Jyu
                                                   PI_MntYmd,
                                                   PO_ErrMsg)
 
-                        If intRv <> Com01Def.C_ERR_NONE Then
+                        If intRv <> Com01Def.C_NORMAL Then
                             Exit Function
                         End If
 
@@ -1530,7 +1530,7 @@ Public Class CLS_D06_Jyu
                                                             PO_ErrMsg)
                             End With
 
-                            If intRv <> Com01Def.C_ERR_NONE Then
+                            If intRv <> Com01Def.C_NORMAL Then
                                 Exit Function
                             End If
 
@@ -1544,7 +1544,7 @@ Public Class CLS_D06_Jyu
                                                   PI_HdStruct.Bd(intBDIdx),
                                                   PI_MntYmd, PO_ErrMsg)
 
-                        If intRv <> Com01Def.C_ERR_NONE Then
+                        If intRv <> Com01Def.C_NORMAL Then
                             Exit Function
                         End If
 
@@ -1555,7 +1555,7 @@ Public Class CLS_D06_Jyu
                                                   PO_ErrMsg,
                                                   PI_HdStruct.Bd(intBDIdx).JMEI_SEQ)
 
-                        If intRv <> Com01Def.C_ERR_NONE Then
+                        If intRv <> Com01Def.C_NORMAL Then
                             Exit Function
                         End If
 
@@ -1574,7 +1574,7 @@ Public Class CLS_D06_Jyu
                                                PI_MntYmd,
                                                PO_ErrMsg)
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1584,7 +1584,7 @@ Public Class CLS_D06_Jyu
                                                    PI_MntYmd,
                                                    PO_ErrMsg)
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1598,7 +1598,7 @@ Public Class CLS_D06_Jyu
                 bytTran = False
             End If
 
-            UpdateOneDenpyo = C_ERR_NONE
+            UpdateOneDenpyo = C_NORMAL
 
             Exit Function
 
@@ -1646,7 +1646,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "DeleteOneDenpyo"
 
-        DeleteOneDenpyo = Com01Def.C_ERR_SYSTEM_ERR
+        DeleteOneDenpyo = Com01Def.C_ERROR
 
         Dim intRv As Integer
 
@@ -1697,7 +1697,7 @@ Public Class CLS_D06_Jyu
                         DeleteOneDenpyo = intRv
                         Exit Function
 
-                    Case C_ERR_NONE
+                    Case C_NORMAL
                         '----------------------------
                         ' 正常
                         '----------------------------
@@ -1716,7 +1716,7 @@ Public Class CLS_D06_Jyu
                                             PO_ErrMsg
                                           )
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1745,7 +1745,7 @@ Public Class CLS_D06_Jyu
                     DeleteOneDenpyo = intRv
                     Exit Function
 
-                Case C_ERR_NONE
+                Case C_NORMAL
                     '----------------------------
                     ' 正常
                     '----------------------------
@@ -1767,7 +1767,7 @@ Public Class CLS_D06_Jyu
                                                PI_MntYmd,
                                                PO_ErrMsg)
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1777,7 +1777,7 @@ Public Class CLS_D06_Jyu
                                                    PI_MntYmd,
                                                    PO_ErrMsg)
 
-                If intRv <> Com01Def.C_ERR_NONE Then
+                If intRv <> Com01Def.C_NORMAL Then
                     Exit Function
                 End If
 
@@ -1790,7 +1790,7 @@ Public Class CLS_D06_Jyu
                                       PI_HdStruct.JDATA_NO,
                                       PO_ErrMsg)
 
-            If intRv <> Com01Def.C_ERR_NONE Then
+            If intRv <> Com01Def.C_NORMAL Then
                 Exit Function
             End If
 
@@ -1801,7 +1801,7 @@ Public Class CLS_D06_Jyu
                                       PI_HdStruct.JDATA_NO,
                                       PO_ErrMsg)
 
-            If intRv <> Com01Def.C_ERR_NONE Then
+            If intRv <> Com01Def.C_NORMAL Then
                 Exit Function
             End If
 
@@ -1812,7 +1812,7 @@ Public Class CLS_D06_Jyu
                                               PI_HdStruct.JDATA_NO,
                                               PO_ErrMsg)
 
-            If intRv <> Com01Def.C_ERR_NONE Then
+            If intRv <> Com01Def.C_NORMAL Then
                 Exit Function
             End If
 
@@ -1824,7 +1824,7 @@ Public Class CLS_D06_Jyu
                 bytTran = False
             End If
 
-            DeleteOneDenpyo = C_ERR_NONE
+            DeleteOneDenpyo = C_NORMAL
 
             Exit Function
 
@@ -1874,7 +1874,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Lock_D01_MIT_HD"
 
-        Lock_D01_MIT_HD = Com01Def.C_ERR_SYSTEM_ERR
+        Lock_D01_MIT_HD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -1942,7 +1942,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Lock_D01_MIT_HD = C_ERR_NONE
+            Lock_D01_MIT_HD = C_NORMAL
 
             Exit Function
 
@@ -1996,7 +1996,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Update_D01_MIT_HD"
 
-        Update_D01_MIT_HD = Com01Def.C_ERR_SYSTEM_ERR
+        Update_D01_MIT_HD = Com01Def.C_ERROR
 
         Dim strSql As String
         Dim intWorkRet As Integer
@@ -2043,7 +2043,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Update_D01_MIT_HD = C_ERR_NONE
+            Update_D01_MIT_HD = C_NORMAL
 
             Exit Function
 
@@ -2089,7 +2089,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Update_D02_MIT_BD"
 
-        Update_D02_MIT_BD = Com01Def.C_ERR_SYSTEM_ERR
+        Update_D02_MIT_BD = Com01Def.C_ERROR
 
         Dim strSql As String
         Dim intWorkRet As Integer
@@ -2137,7 +2137,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Update_D02_MIT_BD = C_ERR_NONE
+            Update_D02_MIT_BD = C_NORMAL
 
             Exit Function
 
@@ -2180,7 +2180,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Lock_D06_JYU_HD"
 
-        Lock_D06_JYU_HD = Com01Def.C_ERR_SYSTEM_ERR
+        Lock_D06_JYU_HD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -2249,7 +2249,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Lock_D06_JYU_HD = C_ERR_NONE
+            Lock_D06_JYU_HD = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -2298,7 +2298,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Insert_D06_JYU_HD"
 
-        Insert_D06_JYU_HD = Com01Def.C_ERR_SYSTEM_ERR
+        Insert_D06_JYU_HD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -2490,7 +2490,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Insert_D06_JYU_HD = C_ERR_NONE
+            Insert_D06_JYU_HD = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -2528,7 +2528,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Update_D06_JYU_HD"
 
-        Update_D06_JYU_HD = Com01Def.C_ERR_SYSTEM_ERR
+        Update_D06_JYU_HD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -2659,7 +2659,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Update_D06_JYU_HD = C_ERR_NONE
+            Update_D06_JYU_HD = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -2697,7 +2697,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Delete_D06_JYU_HD"
 
-        Delete_D06_JYU_HD = Com01Def.C_ERR_SYSTEM_ERR
+        Delete_D06_JYU_HD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -2735,7 +2735,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Delete_D06_JYU_HD = C_ERR_NONE
+            Delete_D06_JYU_HD = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -2776,7 +2776,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Insert_D07_JYU_BD"
 
-        Insert_D07_JYU_BD = Com01Def.C_ERR_SYSTEM_ERR
+        Insert_D07_JYU_BD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -2918,7 +2918,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Insert_D07_JYU_BD = C_ERR_NONE
+            Insert_D07_JYU_BD = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -2959,7 +2959,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Update_D07_JYU_BD"
 
-        Update_D07_JYU_BD = Com01Def.C_ERR_SYSTEM_ERR
+        Update_D07_JYU_BD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -3058,7 +3058,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Update_D07_JYU_BD = C_ERR_NONE
+            Update_D07_JYU_BD = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -3097,7 +3097,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Delete_D07_JYU_BD"
 
-        Delete_D07_JYU_BD = Com01Def.C_ERR_SYSTEM_ERR
+        Delete_D07_JYU_BD = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -3158,7 +3158,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Delete_D07_JYU_BD = C_ERR_NONE
+            Delete_D07_JYU_BD = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -3196,7 +3196,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Delete_D08_JYU_SYUKKA_All"
 
-        Delete_D08_JYU_SYUKKA_All = Com01Def.C_ERR_SYSTEM_ERR
+        Delete_D08_JYU_SYUKKA_All = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -3234,7 +3234,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Delete_D08_JYU_SYUKKA_All = C_ERR_NONE
+            Delete_D08_JYU_SYUKKA_All = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -3274,7 +3274,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Insert_DR06_JYU_HD_LOG"
 
-        Insert_DR06_JYU_HD_LOG = Com01Def.C_ERR_SYSTEM_ERR
+        Insert_DR06_JYU_HD_LOG = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -3436,7 +3436,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Insert_DR06_JYU_HD_LOG = C_ERR_NONE
+            Insert_DR06_JYU_HD_LOG = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------
@@ -3476,7 +3476,7 @@ Public Class CLS_D06_Jyu
 
         Const THIS_METHOD_NAME As String = "Insert_DR07_JYU_BD_LOG_All"
 
-        Insert_DR07_JYU_BD_LOG_All = Com01Def.C_ERR_SYSTEM_ERR
+        Insert_DR07_JYU_BD_LOG_All = Com01Def.C_ERROR
 
         Dim intWorkRet As Integer
 
@@ -3628,7 +3628,7 @@ Public Class CLS_D06_Jyu
 
             End Select
 
-            Insert_DR07_JYU_BD_LOG_All = C_ERR_NONE
+            Insert_DR07_JYU_BD_LOG_All = C_NORMAL
 
         Catch EX As Exception
             '------------------------------------

@@ -107,7 +107,7 @@ Public Class CLS_D21_Htu
                 End If
             End With
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbNewLine _
@@ -202,7 +202,7 @@ Public Class CLS_D21_Htu
 
             End With
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -734,11 +734,11 @@ Public Class CLS_D21_Htu
             PO_ErrMsg = ""
 
             If PI_HdList Is Nothing Then
-                WW_Ret = C_ERR_NONE
+                WW_Ret = C_NORMAL
                 Exit Try
             End If
             If PI_HdList.Count = 0 Then
-                WW_Ret = C_ERR_NONE
+                WW_Ret = C_NORMAL
                 Exit Try
             End If
 
@@ -755,7 +755,7 @@ Public Class CLS_D21_Htu
                 Select Case PI_HdList(i).KousinSiji
                     Case CLS_D21_Htu.enmKouSiji.Add             '更新区分が追加の場合
                         WK_Ret = InsertOneDenpyo(PI_HdList(i), PI_MntYmd, False, PO_ErrMsg, "", PO_SaiWrnMsg)
-                        If WK_Ret <> C_ERR_NONE Then
+                        If WK_Ret <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -764,7 +764,7 @@ Public Class CLS_D21_Htu
                         If WK_Ret = -100 OrElse WK_Ret = -150 Then
                             WW_Ret = WK_Ret
                             Exit Try
-                        ElseIf WK_Ret <> C_ERR_NONE Then
+                        ElseIf WK_Ret <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -773,7 +773,7 @@ Public Class CLS_D21_Htu
                         If WK_Ret = -100 OrElse WK_Ret = -150 Then
                             WW_Ret = WK_Ret
                             Exit Try
-                        ElseIf WK_Ret <> C_ERR_NONE Then
+                        ElseIf WK_Ret <> C_NORMAL Then
                             Exit Try
                         End If
                 End Select
@@ -784,7 +784,7 @@ Public Class CLS_D21_Htu
                 WW_InTrans = False
             End If
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -813,7 +813,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <param name="PO_DenNoMsg">採番警告メッセージ</param>
     ''' <param name="PO_SaiWrnMsg">採番不足警告メッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function InsertOneDenpyo(ByRef PI_HdStruct As CLS_D21_Htu.gtypHtuHd,
                                     ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
@@ -898,7 +898,7 @@ Public Class CLS_D21_Htu
             '-----------------------------
             WK_Ret = FK01_GetSaiban(True, "0", PI_HdStruct.DEN_YMD, WW_Saiban.SAIBANHOU,
                     WW_Saiban.DATA_NO, WW_Saiban.DEN_NO, PO_ErrMsg, WW_Saiban.MIN_NO, WW_Saiban.MAX_NO)
-            If WK_Ret <> C_ERR_NONE Then
+            If WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
@@ -916,12 +916,12 @@ Public Class CLS_D21_Htu
                 If WK_Ret = -100 OrElse WK_Ret = -150 Then
                     WW_Ret = WK_Ret
                     Exit Try
-                ElseIf WK_Ret <> C_ERR_NONE Then
+                ElseIf WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
 
                 WK_Ret = Update_D06_JYU_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.JDATA_NO, PO_ErrMsg)
-                If WK_Ret <> C_ERR_NONE Then
+                If WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
             End If
@@ -930,7 +930,7 @@ Public Class CLS_D21_Htu
             '   発注ヘッダー(発注データヘッダー）の更新
             '-----------------------------
             WK_Ret = Insert_D21_HTU_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
-            If WK_Ret <> C_ERR_NONE Then
+            If WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
             '-----------------------------
@@ -941,7 +941,7 @@ Public Class CLS_D21_Htu
                     Case CLS_D21_Htu.enmKouSiji.Add
                         WK_Ret = Insert_D22_HTU_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PI_HdStruct.HTU_NO,
                                    PI_HdStruct.Bd(i), PI_MntYmd, PO_ErrMsg)
-                        If WK_Ret <> C_ERR_NONE Then
+                        If WK_Ret <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -950,7 +950,7 @@ Public Class CLS_D21_Htu
                             PI_HdStruct.Bd(i).DOUJIHTU_JDATA_NO = PI_HdStruct.Bd(i).JDATA_NO AndAlso PI_HdStruct.Bd(i).DOUJIHTU_JMEI_SEQ = PI_HdStruct.Bd(i).JMEI_SEQ Then
                             WK_Ret = Update_D07_JYU_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.Bd(i).JDATA_NO, PI_HdStruct.Bd(i).JMEI_SEQ,
                                                        PI_HdStruct.HDATA_NO, PI_HdStruct.HTU_NO, PI_MntYmd, PO_ErrMsg)
-                            If WK_Ret <> C_ERR_NONE Then
+                            If WK_Ret <> C_NORMAL Then
                                 Exit Try
                             End If
                         End If
@@ -962,7 +962,7 @@ Public Class CLS_D21_Htu
             '-----------------------------
             If gunyRIREKI_KBN = genmRirekiKbn.Yes Then
                 WK_Ret = Insert_DR21_HTU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg)
-                If WK_Ret <> C_ERR_NONE Then
+                If WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
 
@@ -970,7 +970,7 @@ Public Class CLS_D21_Htu
                 '   発注ボディー履歴(発注データボディ_log）の作成
                 '-----------------------------
                 WK_Ret = Insert_DR22_HTU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, genmLogKbn.Insert, PI_MntYmd, PO_ErrMsg)
-                If WK_Ret <> C_ERR_NONE Then
+                If WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
             End If
@@ -991,7 +991,7 @@ Public Class CLS_D21_Htu
                 End If
             End If
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1026,7 +1026,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_SirKin">仕入金額</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Private Function Insert_D23_HTU_NYUUKA(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                                     ByVal PI_HtuNo As String, ByVal PI_HMeiSeq As Integer, ByVal PI_NyuukaNo As Integer,
@@ -1106,7 +1106,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1126,7 +1126,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PI_CanCommit">TRUEの時にはこのメソッド内で更新処理をコミットする</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function UpdateOneDenpyo(ByRef PI_HdStruct As CLS_D21_Htu.gtypHtuHd,
                                     ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
@@ -1208,12 +1208,12 @@ Public Class CLS_D21_Htu
             If WK_Ret = -100 OrElse WK_Ret = -150 Then
                 WW_Ret = WK_Ret
                 Exit Try
-            ElseIf WK_Ret <> C_ERR_NONE Then
+            ElseIf WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
             WK_Ret = Update_D21_HTU_HD(PI_HdStruct, PI_MntYmd, PO_ErrMsg)
-            If WK_Ret <> C_ERR_NONE Then
+            If WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
@@ -1225,7 +1225,7 @@ Public Class CLS_D21_Htu
                     Case CLS_D21_Htu.enmKouSiji.Add
                         WK_Ret = Insert_D22_HTU_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PI_HdStruct.HTU_NO,
                                    PI_HdStruct.Bd(i), PI_MntYmd, PO_ErrMsg)
-                        If WK_Ret <> C_ERR_NONE Then
+                        If WK_Ret <> C_NORMAL Then
                             Exit Try
                         End If
 
@@ -1234,7 +1234,7 @@ Public Class CLS_D21_Htu
                             PI_HdStruct.Bd(i).DOUJIHTU_JDATA_NO = PI_HdStruct.Bd(i).JDATA_NO AndAlso PI_HdStruct.Bd(i).DOUJIHTU_JMEI_SEQ = PI_HdStruct.Bd(i).JMEI_SEQ Then
                             WK_Ret = Update_D07_JYU_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.Bd(i).JDATA_NO, PI_HdStruct.Bd(i).JMEI_SEQ,
                                                        PI_HdStruct.HDATA_NO, PI_HdStruct.HTU_NO, PI_MntYmd, PO_ErrMsg)
-                            If WK_Ret <> C_ERR_NONE Then
+                            If WK_Ret <> C_NORMAL Then
                                 Exit Try
                             End If
                         End If
@@ -1242,12 +1242,12 @@ Public Class CLS_D21_Htu
                     Case CLS_D21_Htu.enmKouSiji.Upd
                         WK_Ret = Update_D22_HTU_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PI_HdStruct.HTU_NO,
                                    PI_HdStruct.Bd(i), PI_MntYmd, PO_ErrMsg)
-                        If WK_Ret <> C_ERR_NONE Then
+                        If WK_Ret <> C_NORMAL Then
                             Exit Try
                         End If
                     Case CLS_D21_Htu.enmKouSiji.Del
                         WK_Ret = Delete_D22_HTU_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PO_ErrMsg, PI_HdStruct.Bd(i).HMEI_SEQ)
-                        If WK_Ret <> C_ERR_NONE Then
+                        If WK_Ret <> C_NORMAL Then
                             Exit Try
                         End If
                 End Select
@@ -1259,7 +1259,7 @@ Public Class CLS_D21_Htu
             '-----------------------------
             If gunyRIREKI_KBN = genmRirekiKbn.Yes Then
                 WK_Ret = Insert_DR21_HTU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
-                If WK_Ret <> C_ERR_NONE Then
+                If WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
 
@@ -1267,7 +1267,7 @@ Public Class CLS_D21_Htu
                 '   発注ボディー履歴(発注データボディ_log）の作成
                 '-----------------------------
                 WK_Ret = Insert_DR22_HTU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, genmLogKbn.Update, PI_MntYmd, PO_ErrMsg)
-                If WK_Ret <> C_ERR_NONE Then
+                If WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
             End If
@@ -1277,7 +1277,7 @@ Public Class CLS_D21_Htu
                 WW_InTrans = False
             End If
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1304,7 +1304,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PI_CanCommit">TRUEの時にはこのメソッド内で更新処理をコミットする</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function DeleteOneDenpyo(ByRef PI_HdStruct As CLS_D21_Htu.gtypHtuHd,
                                      ByVal PI_MntYmd As String, ByVal PI_CanCommit As Boolean,
@@ -1339,7 +1339,7 @@ Public Class CLS_D21_Htu
             If WK_Ret = -100 OrElse WK_Ret = -150 Then
                 WW_Ret = WK_Ret
                 Exit Try
-            ElseIf WK_Ret <> C_ERR_NONE Then
+            ElseIf WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
@@ -1348,7 +1348,7 @@ Public Class CLS_D21_Htu
             '-----------------------------
             If gunyRIREKI_KBN = genmRirekiKbn.Yes Then
                 WK_Ret = Insert_DR21_HTU_HD_LOG(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, genmLogKbn.Delete, PI_MntYmd, PO_ErrMsg)
-                If WK_Ret <> C_ERR_NONE Then
+                If WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
 
@@ -1356,7 +1356,7 @@ Public Class CLS_D21_Htu
                 '   発注ボディー履歴(発注データボディ_log）の作成
                 '-----------------------------
                 WK_Ret = Insert_DR22_HTU_BD_LOG_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, genmLogKbn.Delete, PI_MntYmd, PO_ErrMsg)
-                If WK_Ret <> C_ERR_NONE Then
+                If WK_Ret <> C_NORMAL Then
                     Exit Try
                 End If
             End If
@@ -1365,7 +1365,7 @@ Public Class CLS_D21_Htu
             '   発注ヘッダー(発注データヘッダー）の削除
             '-----------------------------
             WK_Ret = Delete_D21_HTU_HD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PO_ErrMsg)
-            If WK_Ret <> C_ERR_NONE Then
+            If WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
@@ -1373,7 +1373,7 @@ Public Class CLS_D21_Htu
             '   発注ボディー(発注データボディ）の削除
             '-----------------------------
             WK_Ret = Delete_D22_HTU_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PO_ErrMsg)
-            If WK_Ret <> C_ERR_NONE Then
+            If WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
@@ -1381,7 +1381,7 @@ Public Class CLS_D21_Htu
             '   発注入荷履歴(発注入荷履歴）の削除
             '-----------------------------
             WK_Ret = Delete_D23_HTU_NYUUKA_All(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PO_ErrMsg)
-            If WK_Ret <> C_ERR_NONE Then
+            If WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
@@ -1390,7 +1390,7 @@ Public Class CLS_D21_Htu
             '   削除対象Noの発注伝票Noがある受注データボディーをクリア
             '-----------------------------
             WK_Ret = Update_D07_JYU_BD_DoujiHtuNoClear(PI_HdStruct.KAISYA_CD, PI_HdStruct.HDATA_NO, PI_HdStruct.JDATA_NO, PI_MntYmd, PO_ErrMsg)
-            If WK_Ret <> C_ERR_NONE Then
+            If WK_Ret <> C_NORMAL Then
                 Exit Try
             End If
 
@@ -1399,7 +1399,7 @@ Public Class CLS_D21_Htu
                 WW_InTrans = False
             End If
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1483,7 +1483,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1568,7 +1568,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1596,7 +1596,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_KaisyaCd">会社コード</param>
     ''' <param name="PI_JDataNo">受注データNo</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Update_D06_JYU_HD(ByVal PI_KaisyaCd As String, ByVal PI_JDataNo As Integer,
                                     ByRef PO_ErrMsg As String) As Integer
@@ -1649,7 +1649,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1672,7 +1672,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_HtuNo">発注伝票Ｎｏ</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Update_D07_JYU_BD(ByVal PI_KaisyaCd As String, ByVal PI_JDataNo As Integer, ByVal PI_JMeiSeq As Integer,
                                       ByVal PI_HDataNo As Integer, ByVal PI_HtuNo As String,
@@ -1732,7 +1732,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1753,7 +1753,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_JDataNo">メッセージ表示用受注データNo</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Update_D07_JYU_BD_DoujiHtuNoClear(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer, ByVal PI_JDataNo As Integer,
                                       ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
@@ -1804,7 +1804,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -1823,7 +1823,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_HdStruct">単価一括変更 データ構造体I</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Insert_D21_HTU_HD(ByRef PI_HdStruct As CLS_D21_Htu.gtypHtuHd,
                                     ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
@@ -1996,7 +1996,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2015,7 +2015,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_HdStruct">単価一括変更 データ構造体I</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Update_D21_HTU_HD(ByRef PI_HdStruct As CLS_D21_Htu.gtypHtuHd,
                                     ByVal PI_MntYmd As String, ByRef PO_ErrMsg As String) As Integer
@@ -2138,7 +2138,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2157,7 +2157,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_KaisyaCd">会社コード</param>
     ''' <param name="PI_HDataNo">発注データNo</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Delete_D21_HTU_HD(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                                        ByRef PO_ErrMsg As String) As Integer
@@ -2200,7 +2200,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2222,7 +2222,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_BdStruct">単価一括変更 データ構造体I</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Insert_D22_HTU_BD(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                    ByVal PI_HtuNo As String, ByRef PI_BdStruct As CLS_D21_Htu.gtypHtuBd,
@@ -2357,7 +2357,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2379,7 +2379,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_BdStruct">単価一括変更 データ構造体I</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Update_D22_HTU_BD(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                    ByVal PI_HtuNo As String, ByRef PI_BdStruct As CLS_D21_Htu.gtypHtuBd,
@@ -2474,7 +2474,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2494,7 +2494,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_HDataNo">発注データNo</param>
     ''' <param name="PI_HMeiSeq">発注明細SEQ[省略可ー省略すればその伝票内全削除]</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Delete_D22_HTU_BD(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                                        ByRef PO_ErrMsg As String, Optional ByVal PI_HMeiSeq As Integer = -1) As Integer
@@ -2551,7 +2551,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2570,7 +2570,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_KaisyaCd">会社コード</param>
     ''' <param name="PI_HDataNo">発注データNo</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Delete_D23_HTU_NYUUKA_All(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                                        ByRef PO_ErrMsg As String) As Integer
@@ -2612,7 +2612,7 @@ Public Class CLS_D21_Htu
                     Exit Try
             End Select
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2634,7 +2634,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_LogKbn">ログ区分　1=追加、2=更新、3=削除</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Insert_DR21_HTU_HD_LOG(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                                            ByVal PI_LogKbn As FKDef.genmLogKbn, ByVal PI_MntYmd As String,
@@ -2797,7 +2797,7 @@ Public Class CLS_D21_Htu
             End Select
 
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -2818,7 +2818,7 @@ Public Class CLS_D21_Htu
     ''' <param name="PI_LogKbn">ログ区分　1=追加、2=更新、3=削除</param>
     ''' <param name="PI_MntYmd">更新日付</param>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>処理が正常に行われたかを返す　正常：C_ERR_NONE </returns>
+    ''' <returns>処理が正常に行われたかを返す　正常：C_NORMAL </returns>
     ''' <remarks></remarks>
     Public Function Insert_DR22_HTU_BD_LOG_All(ByVal PI_KaisyaCd As String, ByVal PI_HDataNo As Integer,
                                            ByVal PI_LogKbn As FKDef.genmLogKbn, ByVal PI_MntYmd As String,
@@ -2958,7 +2958,7 @@ Public Class CLS_D21_Htu
             End Select
 
 
-            WW_Ret = C_ERR_NONE
+            WW_Ret = C_NORMAL
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)

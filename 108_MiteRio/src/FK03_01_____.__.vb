@@ -86,7 +86,7 @@ Partial Public Class FRM_FK03_HTU_MEI
                 ' Apart from system, MDI parent, Task Manager or owner shutdowns, the window is
                 ' hidden rather than closed unless LetFormClose is set. The active order row and
                 ' line row are kept, with -1 meaning none.
-                If m_SansyoInfo.LetFormClose = False Then
+                If FK03HtuMei.m_SansyoInfo.LetFormClose = False Then
                     With spd1_Main
                         If .ActiveRowIndex >= 0 Then
                             m_nHdSelectRow = .ActiveRowIndex                        '前回のアクティブ行を保持　B_278

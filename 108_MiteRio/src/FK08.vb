@@ -30,7 +30,7 @@ Public Module FK08
         Public KNG_HSU_FL As genmKngHsuFl
         ''' <summary>
         ''' Compared with &gt;= in the lookups, so the member order of genmTokhinTankaKbn decides
-        ''' which masters are read. TokHin and above read M54; TokNouHinSur and above also read M56.
+        ''' which masters are read. TokHin and above read M54; TokNouHin and above also read M56.
         ''' </summary>
         Public TOKHIN_TANKA_KBN As genmTokhinTankaKbn
 
@@ -515,7 +515,7 @@ Public Module FK08
             '==========================================================================
             '納入先別得意先別商品数量別単価
             '==========================================================================
-            If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokNouHinSur Then
+            If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokNouHin Then
                 ' GetUriTnk precedence, first nonzero price wins: the M56 tier for the delivery
                 ' code, then the M56 tier without a delivery code, then the M54 customer-item
                 ' price, then the item master times the rate. A blank or all-space delivery code
@@ -1329,7 +1329,7 @@ LABEL_END:
                 End If
             End If
 
-            If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokNouHinSur Then
+            If PI_UriTnkArg.TOKHIN_TANKA_KBN >= genmTokhinTankaKbn.TokNouHin Then
                 ' Tier prices depend on this line's quantity, so the dialog shows only the one
                 ' tier that the entered quantity falls into.
                 l_ErrResult = Read_M56_T_N_HIN_SUR_TNK(PI_UriTnkArg.TOKSK_CD, _

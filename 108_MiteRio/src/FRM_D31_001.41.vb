@@ -7,8 +7,6 @@ Imports CMN_Tool.CellType
 Partial Public Class FRM_D31_001
     Inherits FRM_COM01_001
 
-    'バックグラウンドタスクのキック（RUN命令）待ちをスリープするためのWin32API　1 =  1/1000秒
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
 
 
 #Region "定数宣言"

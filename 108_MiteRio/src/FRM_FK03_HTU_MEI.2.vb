@@ -206,7 +206,7 @@ Partial Public Class FRM_FK03_HTU_MEI
                 End If
                 '通貨単位コード表示
                 Me.lblTukaCd.Text = .Lock_TukaCd
-                If gunyGAIKOKU_RIYO = UNYOUKBN_NotApply Then
+                If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Nasi Then
                     '外国契約を使用しない運用の場合、通貨単位コードは表示しない
                     Me.lblTukaCd.Visible = False
                     Me.lblTukaCdTitle.Visible = False

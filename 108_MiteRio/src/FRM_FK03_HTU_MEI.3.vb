@@ -556,11 +556,11 @@ Partial Public Class FRM_FK03_HTU_MEI
         ' Values come from the active child sheet, not the passed sheet. HTU_NO is trimmed, so the
         ' caller gets "123" rather than the padded form.
         PO_Struct.Initialize()
-        PO_Struct.KAISYA_CD = SpdComm.GetCellValue_String(m_shtActiveChild, PI_ChildRow, Spd_Col.KAISYA_CD).Trim
-        PO_Struct.HDATA_NO = SpdComm.GetCellValue_Integer(m_shtActiveChild, PI_ChildRow, Spd_Col.HDATA_NO)
-        PO_Struct.HTU_NO = SpdComm.GetCellValue_String(m_shtActiveChild, PI_ChildRow, Spd_Col.HTU_NO).Trim
-        PO_Struct.HMEI_SEQ = SpdComm.GetCellValue_Integer(m_shtActiveChild, PI_ChildRow, Spd_Col.HMEI_SEQ)
-        PO_Struct.LINE_NO = SpdComm.GetCellValue_Integer(m_shtActiveChild, PI_ChildRow, Spd_Col.LINE_NO)
+        PO_Struct.KAISYA_CD = SpdComm.GetCellValue_String(m_shtActiveChild, PI_ChildRow, fldIdBd.KAISYA_CD).Trim
+        PO_Struct.HDATA_NO = SpdComm.GetCellValue_Integer(m_shtActiveChild, PI_ChildRow, fldIdBd.HDATA_NO)
+        PO_Struct.HTU_NO = SpdComm.GetCellValue_String(m_shtActiveChild, PI_ChildRow, fldIdBd.HTU_NO).Trim
+        PO_Struct.HMEI_SEQ = SpdComm.GetCellValue_Integer(m_shtActiveChild, PI_ChildRow, fldIdBd.HMEI_SEQ)
+        PO_Struct.LINE_NO = SpdComm.GetCellValue_Integer(m_shtActiveChild, PI_ChildRow, fldIdBd.LINE_NO)
     End Sub
 
     ''' <summary>
@@ -601,7 +601,7 @@ Partial Public Class FRM_FK03_HTU_MEI
             ' This is the HDATA_NO of the active parent row, sent as the last launch argument. The
             ' arguments are joined by single spaces with no quoting, so none of the values may
             ' contain a space.
-            strHDataNo = CStr(SpdComm.GetCellValue_Integer(shtSheetView, spd1_Main.ActiveRowIndex, Spd_ColHd.HDATA_NO))
+            strHDataNo = CStr(SpdComm.GetCellValue_Integer(shtSheetView, spd1_Main.ActiveRowIndex, fldIdHd.HDATA_NO))
             spd1_Main = shtSheetView
 
             'パス取得

@@ -176,8 +176,8 @@ Partial Public Class FRM_FK03_JYU_MEI
             ' Day 1 of the month before the server's current month, as yyyyMMdd. For example, any
             ' day in March gives 1 February, and any day in January rolls back to 1 December of
             ' the previous year. Server time is used so every client gets the same default.
-            m_sSearchYmd_1_Def = Format(CDate(gcnnMain.GetSvrTime(False)), "yyyy/MM") & "/01"
-            m_sSearchYmd_1_Def = Format(DateAdd("m", -1, CDate(m_sSearchYmd_1_Def)), "yyyyMMdd")
+            m_sSearchYmd_1_Def = Strings.Format(CDate(gcnnMain.GetSvrTime(False)), "yyyy/MM") & "/01"
+            m_sSearchYmd_1_Def = Strings.Format(DateAdd("m", -1, CDate(m_sSearchYmd_1_Def)), "yyyyMMdd")
             m_sSearchYmd_2_Def = ""
 
             Call InitJoken()

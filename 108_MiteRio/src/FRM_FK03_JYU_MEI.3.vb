@@ -348,68 +348,68 @@ Partial Public Class FRM_FK03_JYU_MEI
                 .RowHeader.Visible = False
 
                 'ヘッダー（列）
-                With .Columns(CInt(fldIdBd.fldRowNo))
+                With .Columns(CInt(fldIdBd.LINE_NO))
                     .StyleName = C_STYLENAME_INTEGER
                     .BackColor = C_CHILDSHEET_COLHEADER_BACKCOLOR
                     .Width = 40.0F
                 End With
                 .ColumnHeader.Cells(0, 0).Text = "行No"
-                With .Columns(CInt(fldIdBd.fldDENKU))
+                With .Columns(CInt(fldIdBd.DENKU_RM))
                     .StyleName = C_STYLENAME_TEXT
                     .Width = 50.0F
                 End With
                 .ColumnHeader.Cells(0, 1).Text = "伝区"
-                With .Columns(CInt(fldIdBd.fldSYUKKA))
+                With .Columns(CInt(fldIdBd.SYUKKA_RM))
                     .StyleName = C_STYLENAME_TEXT_MID
                     .Width = 40.0F
                 End With
                 .ColumnHeader.Cells(0, 2).Text = "出荷"
-                With .Columns(CInt(fldIdBd.fldSHIINTAU))
+                With .Columns(CInt(fldIdBd.HIN_CD))
                     .StyleName = C_STYLENAME_TEXT
                     .Width = 100.0F
                 End With
                 .ColumnHeader.Cells(0, 3).Text = "商品コード"
-                With .Columns(CInt(fldIdBd.fldSHIINMEI))
+                With .Columns(CInt(fldIdBd.HIN_NM1))
                     .StyleName = C_STYLENAME_TEXT
                     .Width = 200.0F
                 End With
                 .ColumnHeader.Cells(0, 4).Text = "品名"
-                With .Columns(CInt(fldIdBd.fldSOUKO))
+                With .Columns(CInt(fldIdBd.SOUKO_RM))
                     .StyleName = C_STYLENAME_TEXT
                     .Width = 80.0F
                 End With
                 .ColumnHeader.Cells(0, 5).Text = "倉庫略名"
-                With .Columns(CInt(fldIdBd.fldTAN))
+                With .Columns(CInt(fldIdBd.TANKA_FL))
                     .StyleName = C_STYLENAME_TEXT_MID
                     .Width = 20.0F
                 End With
                 .ColumnHeader.Cells(0, 6).Text = "単"
-                With .Columns(CInt(fldIdBd.fldIRISUU))
+                With .Columns(CInt(fldIdBd.IRI_SUR))
                     .StyleName = C_STYLENAME_KIN
                     .Width = 80.0F
                 End With
                 .ColumnHeader.Cells(0, 7).Text = "入数"
-                With .Columns(CInt(fldIdBd.fldKESU))
+                With .Columns(CInt(fldIdBd.CASE_SUR))
                     .StyleName = C_STYLENAME_KIN
                     .Width = 80.0F
                 End With
                 .ColumnHeader.Cells(0, 8).Text = "ケース数"
-                With .Columns(CInt(fldIdBd.fldSUURYOU))
+                With .Columns(CInt(fldIdBd.SUR))
                     .StyleName = C_STYLENAME_SUR
                     .Width = 80.0F
                 End With
                 .ColumnHeader.Cells(0, 9).Text = "数量"
-                With .Columns(CInt(fldIdBd.fldJYUURYOU))
+                With .Columns(CInt(fldIdBd.JUR))
                     .StyleName = C_STYLENAME_JUR
                     .Width = 80.0F
                 End With
                 .ColumnHeader.Cells(0, 10).Text = "重量"
-                With .Columns(CInt(fldIdBd.fldTANKA))
+                With .Columns(CInt(fldIdBd.TANKA))
                     .StyleName = C_STYLENAME_TANKA
                     .Width = 80.0F
                 End With
                 .ColumnHeader.Cells(0, 11).Text = "単価"
-                With .Columns(CInt(fldIdBd.fldKINGAKU))
+                With .Columns(CInt(fldIdBd.KIN))
                     .StyleName = C_STYLENAME_KIN
                     .Width = 80.0F
                 End With

@@ -21,66 +21,66 @@ Partial Public Class FRM_FK03_JYU_MEI
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Center,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center)
             ' On failure iRtn keeps the callee's code, and PO_ErrMsg holds the callee's message.
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             iRtn = SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg, 255, True,
                                              FarPoint.Win.Spread.CellHorizontalAlignment.Left,
                                              FarPoint.Win.Spread.CellVerticalAlignment.Center)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             iRtn = SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_MID, PO_ErrMsg, 255, True,
                                              FarPoint.Win.Spread.CellHorizontalAlignment.Center,
                                              FarPoint.Win.Spread.CellVerticalAlignment.Center)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             iRtn = SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_RIGHT, PO_ErrMsg, 255, True,
                                              FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                              FarPoint.Win.Spread.CellVerticalAlignment.Center)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             iRtn = SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg, CellType.DateTimeFormat.ShortDate, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Center,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             ' This is an amount with no decimals and up to 11 integer digits, ±99999999999.
             iRtn = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_KIN, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             ' This matches the HIDE_ZERO style below except for the two leading-zero settings.
             iRtn = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             '※ STYLENAME:C_STYLENAME_INTEGR_HIDE_ZEROは整数をゼロ埋め表示無し、空白表示有りです。
             iRtn = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER_HIDE_ZERO, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, False, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.No)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             iRtn = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             iRtn = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             iRtn = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-            If iRtn <> INT_OK Then GoTo Finish
+            If iRtn <> C_NORMAL Then GoTo Finish
 
             ' The foreign-currency styles are added only when the locked currency is not JPY.
             ' FK02_Search_Tuka must run first, because the decimal digits come from gusrFK02_Tuka.
@@ -91,16 +91,16 @@ Partial Public Class FRM_FK03_JYU_MEI
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-                If iRtn <> INT_OK Then GoTo Finish
+                If iRtn <> C_NORMAL Then GoTo Finish
 
                 iRtn = SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GAI_KIN, gusrFK02_Tuka.KIN_KETA, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True,
                                                   FarPoint.Win.Spread.CellHorizontalAlignment.Right,
                                                   FarPoint.Win.Spread.CellVerticalAlignment.Center,
                                                   FarPoint.Win.Spread.CellType.LeadingZero.Yes)
-                If iRtn <> INT_OK Then GoTo Finish
+                If iRtn <> C_NORMAL Then GoTo Finish
             End If
 
-            iRtn = INT_OK
+            iRtn = C_NORMAL
 
         Catch ex As Exception
             ' Frame 0 of a new StackTrace is the current method, so the message names this
@@ -173,7 +173,7 @@ Finish:
             SetShortcuts_Control(txtInpmanCd, GcShortcut1, Nothing, False)
             SetShortcuts(Me, GcShortcut1, lstExcludeCSs.ToArray(), True)
 
-            iRtn = INT_OK
+            iRtn = C_NORMAL
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -210,7 +210,7 @@ Finish:
                     ' The key is "ColWidth_" plus the enum member name. Renaming a fldIdHd member
                     ' orphans its saved width. Header and detail keys share one section, so
                     ' fldIdHd and fldIdBd names must not collide.
-                    If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, fldIdHd).ToString, sValue) = INT_OK Then
+                    If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, fldIdHd).ToString, sValue) = C_NORMAL Then
                         ' A value that is not numeric or is below 5 is ignored. A header column
                         ' then keeps its current width, and a detail column falls through to the
                         ' default below.
@@ -226,7 +226,7 @@ Finish:
 
 #Region "明細部"
             For i = 0 To 14
-                If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, fldIdBd).ToString, sValue) = INT_OK Then
+                If Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(i, fldIdBd).ToString, sValue) = C_NORMAL Then
                     If IsNumeric(sValue) AndAlso CInt(sValue) >= 5 Then
                         m_nBdColumnWidth(i) = CInt(sValue)
                         ' A valid saved width skips the defaults in the Select.
@@ -236,31 +236,31 @@ Finish:
 
                 ' An index with no Case here keeps whatever m_nBdColumnWidth already holds.
                 Select Case i
-                    Case fldIdBd.KENBAN
+                    Case fldIdBd.LINE_NO
                         m_nBdColumnWidth(i) = 40.0F
 
-                    Case fldIdBd.NOUKI
+                    Case fldIdBd.DENKU_RM
                         m_nBdColumnWidth(i) = 50.0F
 
-                    Case fldIdBd.GYO_NO
+                    Case fldIdBd.SYUKKA_RM
                         m_nBdColumnWidth(i) = 40.0F
 
-                    Case fldIdBd.HIN_NM
+                    Case fldIdBd.HIN_CD
                         m_nBdColumnWidth(i) = 100.0F
 
-                    Case fldIdBd.BIKOU
+                    Case fldIdBd.HIN_NM1
                         m_nBdColumnWidth(i) = 200.0F
 
-                    Case fldIdBd.HIN_CD
+                    Case fldIdBd.SOUKO_RM
                         m_nBdColumnWidth(i) = 80.0F
 
-                    Case fldIdBd.KEISYOUHIN
+                    Case fldIdBd.TANKA_FL
                         m_nBdColumnWidth(i) = 20.0F
 
                     Case fldIdBd.SUR
                         m_nBdColumnWidth(i) = 80.0F
 
-                    Case fldIdBd.NYUSYUKA_CD
+                    Case fldIdBd.IRI_SUR
                         m_nBdColumnWidth(i) = 80.0F
 
                     Case fldIdBd.TANKA
@@ -275,10 +275,10 @@ Finish:
                     Case fldIdBd.GAI_KIN
                         m_nBdColumnWidth(i) = 80.0F
 
-                    Case fldIdBd.SURYO_OVER
+                    Case fldIdBd.CASE_SUR
                         m_nBdColumnWidth(i) = 80.0F
 
-                    Case fldIdBd.SIIRE_TANKA
+                    Case fldIdBd.JUR
                         m_nBdColumnWidth(i) = 80.0F
 
                 End Select
@@ -459,7 +459,7 @@ NEXTcol:
         Try
             PO_ErrMsg = ""
 
-            iRtn = INT_OK
+            iRtn = C_NORMAL
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -524,7 +524,7 @@ Finish:
             ' Height 40 gives 164.
             m_nGrpJoken2Height_Disp = nWork + 24
 
-            iRtn = INT_OK
+            iRtn = C_NORMAL
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -645,7 +645,7 @@ Finish:
                 End If
             End If
 
-            iRtn = INT_OK
+            iRtn = C_NORMAL
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -684,18 +684,18 @@ Finish:
                 '***********************************************
                 '* エラーチェック
                 '***********************************************
-                If ErrCheck_Joken(objMyCtl, strMsg) <> INT_OK Then Exit Try
+                If ErrCheck_Joken(objMyCtl, strMsg) <> C_NORMAL Then Exit Try
 
                 '***********************************************
                 '* 検索用SQL作成
                 '***********************************************
-                If MakeSqlRead(m_sBaseSql, strMsg) <> INT_OK Then Exit Try
+                If MakeSqlRead(m_sBaseSql, strMsg) <> C_NORMAL Then Exit Try
 
                 ' The header and detail queries are both derived from m_sBaseSql, so MakeSqlRead
                 ' must succeed first.
-                If MakeSqlRead_Hd(m_sBaseSql, m_sHdSql, strMsg) <> INT_OK Then Exit Try
+                If MakeSqlRead_Hd(m_sBaseSql, m_sHdSql, strMsg) <> C_NORMAL Then Exit Try
 
-                If MakeSqlRead_Bd(m_sBaseSql, m_sBdSql, strMsg) <> INT_OK Then Exit Try
+                If MakeSqlRead_Bd(m_sBaseSql, m_sBdSql, strMsg) <> C_NORMAL Then Exit Try
             End If
 
 

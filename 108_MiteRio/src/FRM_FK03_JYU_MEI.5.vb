@@ -13,7 +13,6 @@ Partial Public Class FRM_FK03_JYU_MEI
 #Region "Const"
 
     '受注参照関連
-    Private Const C_JYUDSP_EXENAME As String = "FkHb_D06S.exe"      '起動するEXE名
 #End Region
 
 #Region "Member"

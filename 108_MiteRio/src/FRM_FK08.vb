@@ -123,7 +123,7 @@ Public Class FRM_FK08
 
       With FK08.m_FK08Info
         'タイトル設定
-        If .TnkType = TnkType.Uriage Then
+        If .TnkType = FK08TnkType.Uri Then
           Me.Text = "売上単価計算"
         Else
           Me.Text = "仕入単価計算"
@@ -150,7 +150,7 @@ Public Class FRM_FK08
           lblTukaCd.Text = .TukaCd
         End If
 
-        If .TnkType = TnkType.Uriage Then
+        If .TnkType = FK08TnkType.Uri Then
           '売上単価なら「得意先掛率」、仕入単価なら「仕入先掛率」を表示
           lblTkaKakeRate_Title.Text = "得意先掛率"
           If .TokKakeRate = True Then
@@ -248,7 +248,7 @@ EndRtn:
             nTankaWk = m_nSelTnk
           End If
           ' For sales the rate title stays visible even when the row does not use the rate.
-          If FK08.m_FK08Info.TnkType = TnkType.Uriage Then
+          If FK08.m_FK08Info.TnkType = FK08TnkType.Uri Then
             '売上単価なら得意先掛率は常に表示
             lblTkaKakeRate_Title.Visible = True
           End If

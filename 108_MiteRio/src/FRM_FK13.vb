@@ -122,7 +122,7 @@ Public Class FRM_FK13
                 '数量表示桁数の取得
                 m_nZaikoSyosuKeta = FK01.gKetaSUR_SYOSU_DISP
 
-                With m_SansyoInfo
+                With FK13.m_SansyoInfo
                     lblHinCd.Text = .HIN_CD
                     lblHinNm1.Text = .HIN_NM1
                     lblJigyouRm.Text = .Hin_JIGYOU_RM
@@ -209,11 +209,11 @@ Public Class FRM_FK13
 
         ' The button state follows the new row only when the caller allows selection. Otherwise it
         ' stays disabled as SpdDataSetting left it.
-        If m_SansyoInfo.CanSelect Then
+        If FK13.m_SansyoInfo.CanSelect Then
             If e.NewRow = spd1_Main.RowCount - 1 Then
                 btnSelect.Enabled = False
             Else
-                btnSelect.Enabled = m_SansyoInfo.Meisai(e.NewRow).CanSelect
+                btnSelect.Enabled = FK13.m_SansyoInfo.Meisai(e.NewRow).CanSelect
             End If
         End If
     End Sub
@@ -270,7 +270,7 @@ Public Class FRM_FK13
 
                 Dim ZaikoSyosu As Decimal
                 Dim ZaikoSyosuJ As Decimal
-                With m_SansyoInfo
+                With FK13.m_SansyoInfo
                     If Not .Meisai Is Nothing Then
 
                         For i = 0 To .Meisai.Length - 1
@@ -337,7 +337,7 @@ Public Class FRM_FK13
 
                 ' The total row is added after all detail rows, so it is always the last row.
                 ' LeaveCell and SelectData identify it by RowCount - 1.
-                With m_SansyoInfo.Total
+                With FK13.m_SansyoInfo.Total
                     'デリミタ行をセットする
                     spd1_Main.AddRows(intRow, 1)
                     '行数を設定
@@ -395,7 +395,7 @@ Public Class FRM_FK13
                         End With
                     End With
                 End With
-                With m_SansyoInfo
+                With FK13.m_SansyoInfo
                     If Not .Meisai Is Nothing Then
                         '事前選択がある場合
                         If Trim(.InitSel_SOUKO_CD) <> "" Then
@@ -403,7 +403,7 @@ Public Class FRM_FK13
                             ' the first match wins.
                             For j = 0 To .Meisai.Length - 1
                                 With .Meisai(j)
-                                    If Trim(.SOUKO_CD) = Trim(m_SansyoInfo.InitSel_SOUKO_CD) Then
+                                    If Trim(.SOUKO_CD) = Trim(FK13.m_SansyoInfo.InitSel_SOUKO_CD) Then
                                         intDefaultSel = j
                                         Exit For
                                     End If
@@ -437,7 +437,7 @@ Public Class FRM_FK13
                 ' Selection needs both conditions: the caller must allow it, and the preselected
                 ' warehouse must be selectable.
                 btnSelect.Enabled = False
-                With m_SansyoInfo
+                With FK13.m_SansyoInfo
                     If .CanSelect Then
                         '選択可否
                         If intDefaultSel >= 0 AndAlso .Meisai(intDefaultSel).CanSelect Then
@@ -469,14 +469,14 @@ Public Class FRM_FK13
             If spd1_Main.RowCount = 0 OrElse
                 spd1_Main.ActiveRowIndex < 0 OrElse
                 spd1_Main.ActiveRowIndex = spd1_Main.RowCount - 1 OrElse
-                Not m_SansyoInfo.Meisai(spd1_Main.ActiveRowIndex).CanSelect Then
+                Not FK13.m_SansyoInfo.Meisai(spd1_Main.ActiveRowIndex).CanSelect Then
                 Exit Try
             End If
 
             Dim kaMeisai As gtypFK13Meisai = Nothing
-            kaMeisai = m_SansyoInfo.Meisai(spd1_Main.ActiveRowIndex)
+            kaMeisai = FK13.m_SansyoInfo.Meisai(spd1_Main.ActiveRowIndex)
 
-            With m_SansyoInfo
+            With FK13.m_SansyoInfo
                 ' IsSelected is set only here. Cancel and Escape close without it, which is how
                 ' the caller tells a pick from a cancel.
                 .IsSelected = True

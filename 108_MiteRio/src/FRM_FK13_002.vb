@@ -273,7 +273,7 @@ Public Class FRM_FK13_002
                         If .RowCount > 0 Then
 
 
-                            With m_SansyoInfo
+                            With FK13.m_SansyoInfo
 
                                 If Trim(.InitSel_SOUKO_CD) <> "" Then
 
@@ -281,7 +281,7 @@ Public Class FRM_FK13_002
 
                                         With m_ds.Tables(0).Rows(Idx)
 
-                                            If CStr(.Item("SOUKO_CD")).Trim = Trim(m_SansyoInfo.InitSel_SOUKO_CD) Then
+                                            If CStr(.Item("SOUKO_CD")).Trim = Trim(FK13.m_SansyoInfo.InitSel_SOUKO_CD) Then
                                                 InitSelRowIdx = Idx
                                                 Exit For
                                             End If
@@ -308,7 +308,7 @@ Public Class FRM_FK13_002
                         ' Double-click and Enter both check this flag, so it is the single gate
                         ' for choosing a row: the caller must allow selecting and at least one row
                         ' must exist.
-                        btnSelect.Enabled = m_SansyoInfo.CanSelect And (.RowCount > 0)
+                        btnSelect.Enabled = FK13.m_SansyoInfo.CanSelect And (.RowCount > 0)
 
 
                         OkFlag = True
@@ -379,7 +379,7 @@ Public Class FRM_FK13_002
         Sb.AppendLine("   M53.HIN_CD = M52.HIN_CD) ")
         Sb.AppendLine("WHERE ")
         ' Single quotes are doubled so the value stays inside the SQL string literal.
-        Sb.AppendLine(" M53.HIN_CD = '" & Replace(m_SansyoInfo.HIN_CD, "'", "''") & "' AND ")
+        Sb.AppendLine(" M53.HIN_CD = '" & Replace(FK13.m_SansyoInfo.HIN_CD, "'", "''") & "' AND ")
         Sb.AppendLine(" M53.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
         Sb.AppendLine(" ) AS M53S ON ")
         Sb.AppendLine("  (M50.KAISYA_CD = M53S.KAISYA_CD AND ")
@@ -435,7 +435,7 @@ Public Class FRM_FK13_002
                 ' into the table's rows.
                 m_Dr = m_ds.Tables(0).Rows(.ActiveRowIndex)
 
-                With m_SansyoInfo
+                With FK13.m_SansyoInfo
 
                     ' Cancel and Esc close the form without touching IsSelected or SelData.
                     .IsSelected = True

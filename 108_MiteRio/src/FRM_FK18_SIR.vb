@@ -41,7 +41,7 @@ Public Class FRM_FK18_SIR
         Dim wErrMsg As String = ""
 
         Try
-            ' MyInitialize reads m_SansyoInfo.TUKA_CD, so the currency must be set before this
+            ' MyInitialize reads FK18Sir.m_SansyoInfo.TUKA_CD, so the currency must be set before this
             ' form is constructed. It also casts the designer's cell types, which is why
             ' InitializeComponent runs first.
             MyInitialize(wErrMsg)
@@ -119,7 +119,7 @@ Public Class FRM_FK18_SIR
                 tmpCellTypeCurrency = CType(.Columns(colIdx.JUR).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType)
                 tmpCellTypeCurrency.DecimalPlaces = gKetaJUR_SYOSU_DISP
                 '単価／金額（表示時）
-                If m_SansyoInfo.TUKA_CD = "JPY" Then
+                If FK18Sir.m_SansyoInfo.TUKA_CD = "JPY" Then
                     '単価小数部桁数
                     tmpCellTypeCurrency = CType(.Columns(colIdx.TANKA).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType)
                     tmpCellTypeCurrency.DecimalPlaces = gKetaTANKA_SYOSU_DISP
@@ -129,7 +129,7 @@ Public Class FRM_FK18_SIR
                     tmpCellTypeCurrency.DecimalPlaces = 0
                 Else
                     '外貨小数部桁数／“明細外貨単価・金額小数部桁数”
-                    FK02.FK02_Search_Tuka(m_SansyoInfo.TUKA_CD, False, "")
+                    FK02.FK02_Search_Tuka(FK18Sir.m_SansyoInfo.TUKA_CD, False, "")
                     tmpCellTypeCurrency = CType(.Columns(colIdx.TANKA).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType)
                     tmpCellTypeCurrency.DecimalPlaces = FK02.gusrFK02_Tuka.TANKA_KETA  '単価小数部桁数
                     tmpCellTypeCurrency = CType(.Columns(colIdx.KIN).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType)
@@ -145,7 +145,7 @@ Public Class FRM_FK18_SIR
                 ' Stays hidden until a search over all suppliers completes.
                 .Columns(colIdx.SIRSK_NM).Visible = False
 
-                If m_SansyoInfo.TUKA_CD = "JPY" Then
+                If FK18Sir.m_SansyoInfo.TUKA_CD = "JPY" Then
                     .Columns(colIdx.TANKA).Label = "単価"
                     .Columns(colIdx.KIN).Label = "金額"
                 Else
@@ -189,20 +189,20 @@ PROC_EXIT:
         Dim FLG_Initialized As Boolean = False
 
         Try
-            lblSirskCd.Text = m_SansyoInfo.SIRSK_CD
-            lblHinCd.Text = m_SansyoInfo.HIN_CD
-            lblTukaCd.Text = m_SansyoInfo.TUKA_CD
+            lblSirskCd.Text = FK18Sir.m_SansyoInfo.SIRSK_CD
+            lblHinCd.Text = FK18Sir.m_SansyoInfo.HIN_CD
+            lblTukaCd.Text = FK18Sir.m_SansyoInfo.TUKA_CD
             If gunyGAIKOKU_RIYO = 0 Then
                 lblTukaCd_Title.Visible = False
                 lblTukaCd.Visible = False
             End If
 
             '仕入先名称取得
-            If GetSirskNm(m_SansyoInfo.SIRSK_CD, WK_SirskNm1, WK_SirskNm2, WK_ERRMSG) <> 0 Then Exit Sub
+            If GetSirskNm(FK18Sir.m_SansyoInfo.SIRSK_CD, WK_SirskNm1, WK_SirskNm2, WK_ERRMSG) <> 0 Then Exit Sub
             lblSirskNm.Text = WK_SirskNm1 & " " & WK_SirskNm2
 
             '商品名称取得
-            If GetHinNm(m_SansyoInfo.HIN_CD, WK_HinNm1, WK_HinNm2, WK_ERRMSG) <> 0 Then Exit Sub
+            If GetHinNm(FK18Sir.m_SansyoInfo.HIN_CD, WK_HinNm1, WK_HinNm2, WK_ERRMSG) <> 0 Then Exit Sub
             lblHinNm.Text = WK_HinNm1 & " " & WK_HinNm2
 
             '列幅復元
@@ -927,7 +927,7 @@ PROC_EXIT:
                 .AppendLine(" D22.G_TANKA_FL, ")
                 ' For a foreign currency, the foreign price and amount are aliased to TANKA and
                 ' KIN, so the grid binding and SelectData read them under the yen names.
-                If m_SansyoInfo.TUKA_CD = "JPY" Then
+                If FK18Sir.m_SansyoInfo.TUKA_CD = "JPY" Then
                     .AppendLine(" D22.TANKA, ")
                     .AppendLine(" D22.KIN, ")
                 Else
@@ -951,11 +951,11 @@ PROC_EXIT:
                 ' is shown only in that mode.
                 If Not chkAllSirsk.Checked Then
                     '仕入先固定検索
-                    .AppendLine(" D21.SIRSK_CD = '" & Replace(m_SansyoInfo.SIRSK_CD.Trim, "'", "''") & "' AND ")
+                    .AppendLine(" D21.SIRSK_CD = '" & Replace(FK18Sir.m_SansyoInfo.SIRSK_CD.Trim, "'", "''") & "' AND ")
                 End If
                 ' Quotes are doubled so each value stays inside its string literal.
-                .AppendLine(" D21.TUKA_CD = '" & Replace(m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
-                .AppendLine(" D22.HIN_CD = '" & Replace(m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
+                .AppendLine(" D21.TUKA_CD = '" & Replace(FK18Sir.m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
+                .AppendLine(" D22.HIN_CD = '" & Replace(FK18Sir.m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
                 ' Only these slip-category codes are included; the purchase branch uses its own
                 ' set.
                 .AppendLine(" D22.DENKU_CD IN ('010', '020', '030') AND ")
@@ -1016,7 +1016,7 @@ PROC_EXIT:
                 .AppendLine(" D32.G_TANKA_FL, ")
                 ' This is the same currency switch as in the order branch, and the two must change
                 ' together.
-                If m_SansyoInfo.TUKA_CD = "JPY" Then
+                If FK18Sir.m_SansyoInfo.TUKA_CD = "JPY" Then
                     .AppendLine(" D32.TANKA, ")
                     .AppendLine(" D32.KIN, ")
                 Else
@@ -1036,10 +1036,10 @@ PROC_EXIT:
                 .AppendLine("WHERE ")
                 If Not chkAllSirsk.Checked Then
                     '仕入先固定検索
-                    .AppendLine(" D31.SIRSK_CD = '" & Replace(m_SansyoInfo.SIRSK_CD.Trim, "'", "''") & "' AND ")
+                    .AppendLine(" D31.SIRSK_CD = '" & Replace(FK18Sir.m_SansyoInfo.SIRSK_CD.Trim, "'", "''") & "' AND ")
                 End If
-                .AppendLine(" D31.TUKA_CD = '" & Replace(m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
-                .AppendLine(" D32.HIN_CD = '" & Replace(m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
+                .AppendLine(" D31.TUKA_CD = '" & Replace(FK18Sir.m_SansyoInfo.TUKA_CD.Trim, "'", "''") & "' AND ")
+                .AppendLine(" D32.HIN_CD = '" & Replace(FK18Sir.m_SansyoInfo.HIN_CD.Trim, "'", "''") & "' AND ")
                 .AppendLine(" D32.DENKU_CD IN ('110', '120', '130') AND ")
                 .AppendLine(" D31.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
 
@@ -1074,7 +1074,7 @@ PROC_EXIT:
             End If
 
             ' IsSelected is set only here. Closing by Esc or 閉じる leaves it as the caller had it.
-            With m_SansyoInfo
+            With FK18Sir.m_SansyoInfo
                 .IsSelected = True
                 ' When TUKA_CD is not JPY, TANKA holds the foreign unit price, so SelTanka is in
                 ' the dialog's currency. The row index comes from the sheet and is used on the

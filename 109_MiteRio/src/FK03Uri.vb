@@ -234,7 +234,7 @@ Public Module FK03Uri
             TUKA_CD = ""
             SHIP_VIA = ""
             VESSEL_NAME = ""
-            LOG_FL = FKDef.genmLogKbn.Insert
+            LOG_FL = FKDef.genmLogKbn.Cur
         End Sub
     End Structure
 #End Region

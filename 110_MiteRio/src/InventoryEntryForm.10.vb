@@ -217,7 +217,7 @@ Partial Public Class InventoryEntryForm
         ' to reuse an existing slip number.
         ErrCheck_Add_1 = -255
         Dim nRet As Integer
-        Dim aryNskHd As New List(Of StockMovementClass.MovementHeader)
+        Dim aryNskHd As New List(Of StockMovementSlips.MovementHeader)
         Try
             PO_FocusCtl = Nothing
             PO_ErrMsg = ""

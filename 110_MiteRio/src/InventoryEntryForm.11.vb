@@ -524,7 +524,7 @@ Partial Public Class InventoryEntryForm
     Private Function SetGenTnkToBdList(ByRef PO_ErrMsg As String) As Integer
 
         SetGenTnkToBdList = -255
-        Dim BdWk As StockMovementClass.gtypNskBd = Nothing
+        Dim BdWk As StockMovementSlips.MovementLine = Nothing
         Try
             PO_ErrMsg = ""
 
@@ -564,7 +564,7 @@ Partial Public Class InventoryEntryForm
     '------------------------------------------------------------------------------------------
     Private Function ClearBdList_ForCopyAdd(ByRef PO_ErrMsg As String) As Integer
         ClearBdList_ForCopyAdd = -255
-        Dim BdWk As StockMovementClass.gtypNskBd = Nothing
+        Dim BdWk As StockMovementSlips.MovementLine = Nothing
         Try
             PO_ErrMsg = ""
 

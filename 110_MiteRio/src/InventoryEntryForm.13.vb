@@ -13,7 +13,7 @@ Imports FKCOM.FK13
 Partial Public Class InventoryEntryForm
     Inherits FRM_COM01_001
 
-    Private Function ShowLotZaikoBox(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean, ByRef PO_SelLot As FK13Lot.SelectedLot, ByVal PI_KeyDownF3 As Boolean) As Integer
+    Private Function ShowLotZaikoBox(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean, ByRef PO_SelLot As FK13Lot.gtypFK13SelLot, ByVal PI_KeyDownF3 As Boolean) As Integer
 
         ' -255 means error or no selection, 0 means a lot was picked, and 100 is passed through
         ' from the lot dialog.
@@ -132,10 +132,10 @@ Partial Public Class InventoryEntryForm
 
             If PI_KeyDownF3 Then
                 frm = Me
-                RtnCode = FK13Lot.ShowSansyo(frm, TmpArg, PO_SelLot, FK13Lot.eFK13_MODE_KEY.則_次捜査)
+                RtnCode = FK13Lot.ShowSansyo(frm, TmpArg, PO_SelLot, FK13Lot.genmGamenTitle.Kako)
             Else
                 frm = Me
-                RtnCode = FK13Lot.ShowSansyo(frm, TmpArg, PO_SelLot, FK13Lot.eFK13_MODE_KEY.参_照)
+                RtnCode = FK13Lot.ShowSansyo(frm, TmpArg, PO_SelLot, FK13Lot.genmGamenTitle.Normal)
             End If
 
             ' Any nonzero dialog result clears the selection. Only 100 is returned as is; anything
@@ -173,7 +173,7 @@ Exit_Function:
 
 #Region "伝票 in out 入力"
 
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of StockMovementClass.MovementHeader), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of StockMovementSlips.MovementHeader), ByRef PO_SelIdx As Integer) As Integer
 
         Dim RtnCode As Integer = -255
         Dim Msg As String = ""

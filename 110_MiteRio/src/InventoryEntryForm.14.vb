@@ -12,7 +12,7 @@ Partial Public Class InventoryEntryForm
     '■機能　　：スプレットからレコードクラスへの設定処理
     '■返り値　：処理結果 =0:正常  以外:異常
     '■機能説明：
-    Private Function SetSpdFromList(PI_Bd As List(Of SlipLogic.SlipLine), ByRef PO_ErrMsg As String) As Integer
+    Private Function SetSpdFromList(PI_Bd As List(Of StockMovementSlips.MovementLine), ByRef PO_ErrMsg As String) As Integer
         Dim nRowCnt As Integer
         Dim nBaseRowPos As Integer
 

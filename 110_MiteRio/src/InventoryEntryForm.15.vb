@@ -64,10 +64,10 @@ Partial Public Class InventoryEntryForm
 
                 'データ制御
                 Dim wLotfl As genmLotFl
-                Dim wIdouSakiZaikoTekiyou As StockControlFlag
+                Dim wIdouSakiZaikoTekiyou As genmZaikoYouhi
 
 
-                wIdouSakiZaikoTekiyou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu), StockControlFlag)
+                wIdouSakiZaikoTekiyou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu), genmZaikoYouhi)
                 wKngHsuFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu), genmKngHsuFl)
 
 
@@ -154,7 +154,7 @@ Partial Public Class InventoryEntryForm
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu, OldNioroshiKin)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu, 0)
 
-                    wIdouSakiZaikoTekiyou = StockControlFlag.NotNeed
+                    wIdouSakiZaikoTekiyou = genmZaikoYouhi.NotNeed
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(30).Dan, .Fld(30).Retu, wIdouSakiZaikoTekiyou)
                     SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(31).Dan, .Fld(31).Retu, Nothing)
 

@@ -289,8 +289,8 @@ Partial Public Class InventoryEntryForm
                 '単価を符号合わせを行う
                 Select Case PI_HinStruct.GENKA_HOU
                     ' The costing method decides which unit figure goes into the Fld(17) cell.
-                    ' LastSir, ZenkaiZaiko and Sss_Tnk take the inventory price picked above.
-                    Case genmGenkaHou.LastSir, genmGenkaHou.ZenkaiZaiko, genmGenkaHou.Sss_Tnk
+                    ' LastSir, SoukoMovingAvg and MonthAvg take the inventory price picked above.
+                    Case genmGenkaHou.LastSir, genmGenkaHou.SoukoMovingAvg, genmGenkaHou.MonthAvg
                         '最終仕入単価、前回在庫での金額を計算
                         r_tanka = r_zaiko_tnk
                     Case genmGenkaHou.Lot

@@ -455,7 +455,7 @@ Partial Public Class InventoryEntryForm
             '画面入力不能
             Me.Enabled = False
 
-            m_NskOld.KousinSiji = StockMovementClass.enmKouSiji.Del
+            m_NskOld.KousinSiji = StockMovementSlips.UpdateAction.Del
 
             If m_NskOld.DENH_FL = 1 Then strKakunin = strKakunin & "伝票発行済みですので、通常は削除すべきではありません。" & vbCrLf
             If strKakunin <> "" Then strKakunin = strKakunin & vbCrLf
@@ -567,11 +567,11 @@ Partial Public Class InventoryEntryForm
                     Case MyMode.AddEntry
                         .DATA_NO = 0 '追加なのでHDのNoは0をセット
                         .DEN_NO = txtDenNo.Text
-                        .KousinSiji = StockMovementClass.enmKouSiji.Add
+                        .KousinSiji = StockMovementSlips.UpdateAction.Add
                     Case MyMode.EditEntry
                         .DATA_NO = m_NskOld.DATA_NO 'HDのレコードＮＯ
                         .DEN_NO = m_NskOld.DEN_NO
-                        .KousinSiji = StockMovementClass.enmKouSiji.Upd
+                        .KousinSiji = StockMovementSlips.UpdateAction.Update
                 End Select
 
             End With

@@ -61,7 +61,7 @@ Partial Public Class InventoryEntryForm
                 .Edit = FK01.FK01_Kengen_CanEdit(-1)
                 .Delete = FK01.FK01_Kengen_CanDelete(-1)
             End With
-            Me._voucherManager = New StockMovementClass(FK01.gcnnMain)
+            Me._voucherManager = New StockMovementSlips(FK01.gcnnMain)
             Me.titleMenu.Visible = True
             Me.SetMyTitleMenu()
         Catch ex As Exception
@@ -112,7 +112,7 @@ Partial Public Class InventoryEntryForm
                 Next
 
             End If
-            i_ErrNum = FK02.FK02_Search_Tanto(FK01.gstrInpMan, False, FK02.UsageKind.SiyoAll, "", "")
+            i_ErrNum = FK02.FK02_Search_Tanto(FK01.gstrInpMan, False, FK02.FK02Siyokbn.SiyoAll, "", "")
             If i_ErrNum = RTN_OK Then
                 m_InpMan = FK02.gusrFK02_Tanto
             Else

@@ -15,7 +15,7 @@ Partial Public Class InventoryEntryForm
 
             Dim intD As Integer
             Dim intL As Integer
-            Dim objNskBd As New StockMovementClass.gtypNskBd
+            Dim objNskBd As New StockMovementSlips.MovementLine
 
             ' The list is rebuilt on every call, so it always matches the grid as it is now.
             m_NskNew.Bd.Clear()
@@ -191,15 +191,15 @@ Partial Public Class InventoryEntryForm
                     '更新指示設定
                     If Row_MEI_SEQ = 0 Then
                         If objNskBd.DelChk = True Then
-                            objNskBd.KousinSiji = StockMovementClass.enmKouSiji.Skip
+                            objNskBd.KousinSiji = StockMovementSlips.UpdateAction.Skip
                         Else
-                            objNskBd.KousinSiji = StockMovementClass.enmKouSiji.Add
+                            objNskBd.KousinSiji = StockMovementSlips.UpdateAction.Add
                         End If
                     Else
                         If objNskBd.DelChk = True Then
-                            objNskBd.KousinSiji = StockMovementClass.enmKouSiji.Del
+                            objNskBd.KousinSiji = StockMovementSlips.UpdateAction.Del
                         Else
-                            objNskBd.KousinSiji = StockMovementClass.enmKouSiji.Upd
+                            objNskBd.KousinSiji = StockMovementSlips.UpdateAction.Update
                         End If
                     End If
 

@@ -36,7 +36,7 @@ Partial Public Class InventoryEntryForm
         ' holds both numeric results and DialogResult values; Option Strict Off allows the
         ' implicit conversion.
         Dim lngRtn As Integer
-        Dim lstDenpyo As New List(Of StockMovementClass.MovementHeader)
+        Dim lstDenpyo As New List(Of StockMovementSlips.MovementHeader)
 
         Dim i As Integer
         Dim lngRow As Integer
@@ -330,7 +330,7 @@ Partial Public Class InventoryEntryForm
                     '品名コードが入力されている場合
                     If Trim(m_NskNew.Bd(i).HIN_CD) <> "" AndAlso Trim(m_NskNew.Bd(i).DENKU_CD) <> "713" Then
                         '在庫処理区分チェック
-                        If m_NskNew.Bd(i).Hin_ZAIKO_YOUHI <> FKDef.StockControlFlag.Need Then
+                        If m_NskNew.Bd(i).Hin_ZAIKO_YOUHI <> FKDef.genmZaikoYouhi.Need Then
                             PO_ErrRow = lngRow + m_SpdInfo.Fld(2).Dan
                             PO_ErrCol = m_SpdInfo.Fld(2).Retu
                             PO_ErrMsg = "この商品は在庫管理不要の商品です。"

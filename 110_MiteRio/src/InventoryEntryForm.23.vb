@@ -251,7 +251,7 @@ Partial Public Class InventoryEntryForm
         Try
             Dim r As Integer
 
-            Dim NskHD_LST As New List(Of StockMovementClass.MovementHeader)
+            Dim NskHD_LST As New List(Of StockMovementSlips.MovementHeader)
             Dim sbSQL As New System.Text.StringBuilder
             Dim dstTmp As DataSet = Nothing
             Dim CurDenNo As String = ""

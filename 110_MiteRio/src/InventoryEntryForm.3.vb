@@ -5,7 +5,7 @@ Imports ControlHelpers
 Imports MiteRio.MasterCommon
 Imports MiteRio.MasterLookup
 Imports MiteRio.FK03Nsk
-Imports MiteRio.StockMovementClass
+Imports MiteRio.StockMovementSlips
 
 Partial Public Class InventoryEntryForm
     Inherits FRM_COM01_001

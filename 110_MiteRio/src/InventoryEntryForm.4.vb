@@ -127,7 +127,7 @@ Partial Public Class InventoryEntryForm
                             End If
                         Case 7
                             ''ロットNO検索
-                            Dim udtLot As New FK13Lot.SelectedLot
+                            Dim udtLot As New FK13Lot.gtypFK13SelLot
                             e.Handled = True
                             ' The lot box opens even when the cell is not editable, but the chosen
                             ' lot is applied only when the cell is editable and the box returns 0.
@@ -159,7 +159,7 @@ Partial Public Class InventoryEntryForm
                                 If e.KeyCode = Keys.Space Then
                                     '単独検索
                                     FK02.gusrFK02_HinCdTop = sHinCdTopBk
-                                    nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.UsageKind.SiyoOn, "", "", Me.m_sKnskInitJigyouCd, 1, 0, 0, "", 0, 0, 0, 0)
+                                    nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", Me.m_sKnskInitJigyouCd, 1, 0, 0, "", 0, 0, 0, 0)
                                     If nRet = 0 Then
                                         '商品をセット
                                         m_MeisaiInput_Hin = FK02.gusrFK02_Hin
@@ -173,7 +173,7 @@ Partial Public Class InventoryEntryForm
 
                                 ElseIf e.KeyCode = Keys.F4 Then
                                     FK02.gusrFK02_HinCdTop = sHinCdTopBk
-                                    nRet = FK02.FK02_SearchMulti_Hin(FK02.UsageKind.SiyoOn, "", "", Me.m_sKnskInitJigyouCd, 1, 0, 0, "", 0, 0, 0, 0)
+                                    nRet = FK02.FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, "", "", Me.m_sKnskInitJigyouCd, 1, 0, 0, "", 0, 0, 0, 0)
                                     If nRet = 0 Then
                                         ' Layout stays suspended for the whole loop. The Finally
                                         ' block calls ResumeLayout again, so an exception partway
@@ -214,7 +214,7 @@ Partial Public Class InventoryEntryForm
                             '処理区分に「返品」以外が選ばれた場合は無効
                             If Not (cboSyoriKbn.SelectedIndex = 1 And e.KeyCode = Keys.Space) Then
                                 ''ロットNO検索
-                                Dim udtLot As New FK13Lot.SelectedLot
+                                Dim udtLot As New FK13Lot.gtypFK13SelLot
                                 e.Handled = True
                                 nRet = ShowLotZaikoBox(nDan_Top, bCellEditable And cboSyoriKbn.SelectedIndex <> 1, udtLot, False)
                                 If bCellEditable And nRet = 0 Then
@@ -255,7 +255,7 @@ Partial Public Class InventoryEntryForm
                             If txtEditorStr_Cd.Modified = True Then
                                 If txtEditorStr_Cd.Text <> "" Then
                                     '商品コードからデータの読み込み
-                                    nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.UsageKind.SiyoOn, "", "", "", 1, 0, 0, "", 0, 0, 0, 0)
+                                    nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 1, 0, 0, "", 0, 0, 0, 0)
                                     If nRet = 0 Then
                                         m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                         With txtEditorStr_Cd
@@ -279,7 +279,7 @@ Partial Public Class InventoryEntryForm
                                 ''商品マスタ検索 単独検索
                                 e.Handled = True
                                 FK02.gusrFK02_HinCdTop = sHinCdTopBk
-                                nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.UsageKind.SiyoOn, "", "", Me.m_sKnskInitJigyouCd, 1, 0, 0, "", 0, 0, 0, 0)
+                                nRet = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", Me.m_sKnskInitJigyouCd, 1, 0, 0, "", 0, 0, 0, 0)
                                 If nRet = 0 Then
                                     '品番をセット
                                     m_MeisaiInput_Hin = FK02.gusrFK02_Hin
@@ -400,7 +400,7 @@ Partial Public Class InventoryEntryForm
                         Case 5
                             e.Handled = True
                             ''倉庫検索  ※areaは使わない
-                            If FK02.FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.UsageKind.SiyoOn, m_Tanto.JIGYOU_CD, -1) = 0 Then
+                            If FK02.FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1) = 0 Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
                                     .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
@@ -422,7 +422,7 @@ Partial Public Class InventoryEntryForm
                             e.Handled = True
                             e.Handled = True
                             ''倉庫検索  ※areaは使わない
-                            If FK02.FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.UsageKind.SiyoOn, m_Tanto.JIGYOU_CD, -1) = 0 Then
+                            If FK02.FK02_Search_Souko(txtEditorStr_Nm.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1) = 0 Then
                                 With m_MeisaiInput_Souko
                                     .Initialize()
                                     .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim

@@ -23,7 +23,7 @@ Partial Public Class InventoryEntryForm
     ''' 行ヘッダ右クリックメニュー[倉庫別在庫情報]を押下する処理
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub mnuZaiko_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuZaiko.Click
+    Private Sub mnuZaiko_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles StockMenu.Click
         'ローカル宣言
         Dim sMsg As String = ""
         Try
@@ -65,8 +65,8 @@ Partial Public Class InventoryEntryForm
             ' Closes the editor on the old cell before ShowEditor opens one on the target cell.
             HideEditor(True)
             '挿入した行に入力フォーカスを移す。
-            With m_SpdInfo.Fld(fldId.denpyoKbnKbn)
-                ' Places the editor on the denpyoKbnKbn cell of the inserted record. That cell is
+            With m_SpdInfo.Fld(fldId.HIN_CD)
+                ' Places the editor on the HIN_CD cell of the inserted record. That cell is
                 ' Dan 0, Retu 2, so it is at sheet row intSelRow and column 2.
                 ShowEditor(intSelRow + .Dan, .Retu, True, False)
             End With
@@ -502,7 +502,7 @@ Partial Public Class InventoryEntryForm
                     .CanEditAsNewRow = False
 
                     Select Case i
-                        Case fldId.chk
+                        Case fldId.DelChk
                             'チェックボックス
                             .Retu = 0
                             .Dan = 0
@@ -514,7 +514,7 @@ Partial Public Class InventoryEntryForm
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        Case fldId.syoriKbn
+                        Case fldId.DENKU_RM
                             '処理区分(入庫処理・出庫処理等)
                             .Retu = 1
                             .Dan = 0
@@ -522,113 +522,113 @@ Partial Public Class InventoryEntryForm
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.denpyoKbnKbn
+                        Case fldId.HIN_CD
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.tanaCd
+                        Case fldId.HIN_NM1
                             .Retu = 2
                             .Dan = 1
-                            ' This field spans columns 2 and 3 on Dan 1. tanaNm sits at column 3
+                            ' This field spans columns 2 and 3 on Dan 1. KIKAKU sits at column 3
                             ' on Dan 0, so the two do not overlap.
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.tanaNm
+                        Case fldId.KIKAKU
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.kikaku
+                        Case fldId.SOUKO_CD
                             .Retu = 4
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.syohinNm
+                        Case fldId.SOUKO_RM
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.outSurDbl
+                        Case fldId.LOT_NO
                             .Retu = 5
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.outSurBairitu
+                        Case fldId.LOT_RENBAN
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
 
-                        Case fldId.outYmd
+                        Case fldId.SELL_BY_YMD
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
 
-                        Case fldId.outYmdBairitu
+                        Case fldId.G_TANKA_FL
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.outLotKin
+                        Case fldId.IRI_SUR
                             .Retu = 8
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.outKin
+                        Case fldId.CASE_SUR
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.outJurKin
+                        Case fldId.JUR
                             .Retu = 9
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.tanaSikibetu
+                        Case fldId.JUR_TANI_NM
                             .Retu = 10
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.outSur
+                        Case fldId.SUR
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.Dummy1
+                        Case fldId.TANI_NM
                             .Retu = 10
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.outJurTanka
+                        Case fldId.TANKA
                             .Retu = 11
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.outTanka
+                        Case fldId.KIN
                             .Retu = 12
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.nyuSoukoCd
+                        Case fldId.BIKOU
                             '入庫倉庫コード
                             .Retu = 13
                             .Dan = 0
@@ -636,14 +636,14 @@ Partial Public Class InventoryEntryForm
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.Dummy2
+                        Case fldId.BIKOU2
                             .Retu = 13
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.nyukoMikeiyou
+                        Case fldId.CHECK_MK
                             .Retu = 14
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
@@ -692,73 +692,73 @@ Partial Public Class InventoryEntryForm
                     .CanEditAsNewRow = False
 
                     Select Case i
-                        Case fldId.tanaNo
+                        Case fldId.MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.Dummy3
+                        Case fldId.DENKU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.Dummy4
+                        Case fldId.HIN_SYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.Dummy5
+                        Case fldId.HIN_SYU_BNR
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.Dummy6
+                        Case fldId.Hin_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.nyukoCnt
+                        Case fldId.Hin_LOT_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             ' Hidden fields start from the enum defaults shown here, so new rows
                             ' carry these flags until the row is filled.
                             .ValueAsNewRow = FKDef.genmLotFl.Normal
 
-                        Case fldId.syunyukoSur
+                        Case fldId.Hin_TANI_JUR
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.syunyukoKin
+                        Case fldId.Hin_HIRI_SUR
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.zaikoYouhi    '在庫要否
+                        Case fldId.Hin_ZAIKO_YOUHI    '在庫要否
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.StockControlFlag.NotNeed
+                            .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
 
-                        Case fldId.genkaHouhou   '原価方法
+                        Case fldId.Hin_GENKA_HOU   '原価方法
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
 
-                        Case fldId.kngHsuFl      '金額端数処理
+                        Case fldId.Hin_KNG_HSU_FL      '金額端数処理
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmKngHsuFl.Down
 
-                        Case fldId.jutyuJurTanka  '重量単価
+                        Case fldId.GenTnk_Standard  '標準原価単価
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.jutyuLotTanka  '単価
+                        Case fldId.GenTnk_Zaiko  '在庫原価単価
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.SetKosuu
+                        Case fldId.LotUriCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.LotKosuu
+                        Case fldId.LotNskCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.HakoKosuu
+                        Case fldId.LotPrdCnt
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.nehuda
+                        Case fldId.LOT_IN_YMD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
@@ -830,7 +830,7 @@ Partial Public Class InventoryEntryForm
             PO_ErrMsg = ""
 
             '規格項目名称の変更
-            With m_SpdInfo.Fld(fldId.tanaNm)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 ' The column header is addressed with the field's Dan as the header row. The
                 ' header is therefore expected to have one row per record Dan.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
@@ -845,13 +845,13 @@ Partial Public Class InventoryEntryForm
 
             '入り数
             If FK01.gunyUSE_IRISU_CASE <> FKDef.genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(fldId.outLotKin)
+                With m_SpdInfo.Fld(fldId.IRI_SUR)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(fldId.outKin)
+                With m_SpdInfo.Fld(fldId.CASE_SUR)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True

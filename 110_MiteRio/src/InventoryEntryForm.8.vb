@@ -97,26 +97,26 @@ Partial Public Class InventoryEntryForm
 #Disable Warning BC42016 ' 暗黙的な型変換です。  'SpreadのCell値をRsetなどに設定する場合は、Cellの情報(Dan,Retu,DateTyp)に合せる必要がある。
             ' This reads the 伝区 code as it was before this edit. For the 伝区 column, the new code
             ' is written only afterwards.
-            strTrg = SpdComm.GetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f23_Denku).Dan, m_SpdInfo.Fld(ColsFK13.f23_Denku).Retu)
+            strTrg = SpdComm.GetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
 
             '伝区Idxを再取得
             FK07.FK07_GetDenkuIdx(m_Denku, strTrg)
 
             Select Case iTgtCol
-                Case ColsFK13.f1_Denku_Nm : '伝区
+                Case fldId.DENKU_RM : '伝区
 
                     ' Every branch relies on the write call to report through blnHasData. Only
                     ' when it is set do the dependent recalculations run and the update button get
                     ' enabled.
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f23_Denku).Dan, m_SpdInfo.Fld(ColsFK13.f23_Denku).Retu, strTgtValue, blnHasData)
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu, strTgtValue, blnHasData)
 
                     If blnHasData Then '表示名をセット
-                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f1_Denku_Nm).Dan, m_SpdInfo.Fld(ColsFK13.f1_Denku_Nm).Retu, strTgtText2, False)
+                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, m_SpdInfo.Fld(fldId.DENKU_RM).Retu, strTgtText2, False)
                         SpdInput_On_Denku(intRow, True)
 
                     End If
                 '-------------------------------
-                Case ColsFK13.f2_Hin_CD : '品番
+                Case fldId.HIN_CD : '品番
                     '-- 品番マスタから該当データ(gtypHin_Rec)を取得
                     If strTgtText = "" Then
                         '入力クリア ==> lost focus時の処理と同等の処理を行う
@@ -124,7 +124,7 @@ Partial Public Class InventoryEntryForm
                     ElseIf strTgtText = m_MeisaiInput_Hin.HIN_CD Then
                         '変更なし
 
-                    ElseIf FK02.FK02_Search_Hin(strTgtText, False, FK02.UsageKind.SiyoOn, "", "", "", 1, 0, 0, "", 0, 0, 0, 0) = 0 Then
+                    ElseIf FK02.FK02_Search_Hin(strTgtText, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 1, 0, 0, "", 0, 0, 0, 0) = 0 Then
                         ' Search result 0 means the item was found, and the record is taken from
                         ' the shared MasterLookup field. If the code equals the buffered one, the
                         ' buffer is kept, but the cell is still rewritten and recalculated.
@@ -139,7 +139,7 @@ Partial Public Class InventoryEntryForm
                         strTgtText = ""
                     End If
 
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f2_Hin_CD).Dan, m_SpdInfo.Fld(ColsFK13.f2_Hin_CD).Retu, strTgtText, blnHasData)
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, strTgtText, blnHasData)
 
 
                     If blnHasData Then
@@ -155,82 +155,82 @@ Partial Public Class InventoryEntryForm
                     End If
 
                 '-------------------------------
-                Case ColsFK13.f5_SoukoCd : '倉庫
+                Case fldId.SOUKO_CD : '倉庫
 
                     ' The name search runs only when no warehouse code is buffered. The cell is
                     ' always written from the buffer, never from strTgtText.
                     If m_MeisaiInput_Souko.SOUKO_CD.Trim = "" Then
                         '-- 名称のみを入力し、コードを入力していない場合、名称による再検索処理を行う
                         '倉庫マスタから検索   倉庫名が入力されている場合、あいまい検索を行う
-                        FK02.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, FK02.UsageKind.SiyoAll, "", -1)
+                        FK02.FK02_Search_Souko(txtEditorStr_Nm.Text.Trim, False, FK02.FK02Siyokbn.SiyoAll, "", -1)
                         m_MeisaiInput_Souko.SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD
                         m_MeisaiInput_Souko.SOUKO_RM = FK02.gusrFK02_Souko.SOUKO_RM
                         m_MeisaiInput_Souko.Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD
                     End If
 
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f5_SoukoCd).Dan, m_SpdInfo.Fld(ColsFK13.f5_SoukoCd).Retu, m_MeisaiInput_Souko.SOUKO_CD, blnHasData)
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, m_MeisaiInput_Souko.SOUKO_CD, blnHasData)
                     If blnHasData Then
-                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f6_Souko_Nm).Dan, m_SpdInfo.Fld(ColsFK13.f6_Souko_Nm).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
                         SpdSetCellState_OneLine(intRow)
 
                     End If
 
-                Case ColsFK13.f7_LotNo : 'ロットNo
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f7_LotNo).Dan, m_SpdInfo.Fld(ColsFK13.f7_LotNo).Retu, strTgtText, blnHasData)
+                Case fldId.LOT_NO : 'ロットNo
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.LOT_NO).Dan, m_SpdInfo.Fld(fldId.LOT_NO).Retu, strTgtText, blnHasData)
                     ' The 入庫日 cell is filled from the lot buffer on every lot edit, whatever was
                     ' typed.
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f38_in_Day).Dan, m_SpdInfo.Fld(ColsFK13.f38_in_Day).Retu, m_MeisaiInput_LotNo.LOT_IN_YMD, True)
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan, m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, m_MeisaiInput_LotNo.LOT_IN_YMD, True)
                     SpdInput_On_LotNo(intRow, blnHasData)
-                Case ColsFK13.f9_Tyuui
-                    SpdComm.SetCellValue_Date(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f9_Tyuui).Dan, m_SpdInfo.Fld(ColsFK13.f9_Tyuui).Retu, strTgtText, blnHasData)
-                Case ColsFK13.f10_Pcode
+                Case fldId.SELL_BY_YMD
+                    SpdComm.SetCellValue_Date(spd1_Main, intRow + m_SpdInfo.Fld(fldId.SELL_BY_YMD).Dan, m_SpdInfo.Fld(fldId.SELL_BY_YMD).Retu, strTgtText, blnHasData)
+                Case fldId.G_TANKA_FL
                     ' The item is fetched again from this row's 品番 cell rather than from
                     ' m_MeisaiInput_Hin, which is a single buffer shared by all rows.
-                    Dim strHinCdRuiCd As String = SpdComm.GetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f2_Hin_CD).Dan, m_SpdInfo.Fld(ColsFK13.f2_Hin_CD).Retu)
-                    FK02.FK02_Search_Hin(strHinCdRuiCd, False, FK02.UsageKind.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+                    Dim strHinCdRuiCd As String = SpdComm.GetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+                    FK02.FK02_Search_Hin(strHinCdRuiCd, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
                     m_MeisaiInput_Hin = FK02.gusrFK02_Hin
 
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f10_Pcode).Dan, m_SpdInfo.Fld(ColsFK13.f10_Pcode).Retu, strTgtText, blnHasData)
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu, strTgtText, blnHasData)
                     If blnHasData Then
                         SpdInput_On_GTankaFl(intRow, m_MeisaiInput_Hin)
                     End If
-                ' 入数 and 数量 share one handler, and iTgtCol picks the target cell.
-                Case ColsFK13.f12_Irisu, ColsFK13.f11_Suryo
+                ' 入数 and ケース share one handler, and iTgtCol picks the target cell.
+                Case fldId.CASE_SUR, fldId.IRI_SUR
                     SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(iTgtCol).Dan, m_SpdInfo.Fld(iTgtCol).Retu, decTgtValue, blnHasData)
                     If blnHasData Then
                         SpdInput_On_IriSur_CaseSur(intRow, True, True)
                     End If
 
-                Case ColsFK13.f15_Jyu
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f15_Jyu).Dan, m_SpdInfo.Fld(ColsFK13.f15_Jyu).Retu, decTgtValue, blnHasData)
+                Case fldId.JUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, decTgtValue, blnHasData)
                     If blnHasData Then
                         SpdInput_On_Jur(intRow, True)
                     End If
-                Case ColsFK13.f14_Kg
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f14_Kg).Dan, m_SpdInfo.Fld(ColsFK13.f14_Kg).Retu, decTgtValue, blnHasData)
+                Case fldId.SUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, decTgtValue, blnHasData)
                     If blnHasData Then
                         SpdInput_On_Sur(intRow, True)
                     End If
-                Case ColsFK13.f16_tani
+                Case fldId.TANI_NM
                     ' The unit text is cut to 4 by Com06_StrCut before it is stored.
                     strTgtText = Com06.Com06_StrCut(strTgtText, 4, "L", False).Trim
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f16_tani).Dan, m_SpdInfo.Fld(ColsFK13.f16_tani).Retu, strTgtText, blnHasData)
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.TANI_NM).Dan, m_SpdInfo.Fld(fldId.TANI_NM).Retu, strTgtText, blnHasData)
 
-                Case ColsFK13.f17_Tanka
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f17_Tanka).Dan, m_SpdInfo.Fld(ColsFK13.f17_Tanka).Retu, decTgtValue, blnHasData)
+                Case fldId.TANKA
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, decTgtValue, blnHasData)
                     If blnHasData Then
                         SpdInput_On_Tanka(intRow, True)
                     End If
                 ' An amount typed in directly only refreshes the totals. The price is not
                 ' recalculated from it.
-                Case ColsFK13.f18_Kin
-                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f18_Kin).Dan, m_SpdInfo.Fld(ColsFK13.f18_Kin).Retu, decTgtValue, blnHasData)
+                Case fldId.KIN
+                    SpdComm.SetCellValue_Decimal(spd1_Main, intRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, decTgtValue, blnHasData)
                     If blnHasData Then
                         RefreshTotal(intRow)
                     End If
-                Case ColsFK13.f3_Beforu_Irisu, ColsFK13.f4_Beforu_case_Sr
+                Case fldId.HIN_NM1, fldId.KIKAKU
                     SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(iTgtCol).Dan, m_SpdInfo.Fld(iTgtCol).Retu, strTgtText, blnHasData)
-                Case ColsFK13.f19_KataSikiNO_Top5
+                Case fldId.BIKOU
                     'strTgtTextから複数行かどうかを判断する⇒複数行なら1-2行目を抽出。
 
                     Dim str1 As String = "" : Dim str2 As String = ""
@@ -243,23 +243,23 @@ Partial Public Class InventoryEntryForm
                             SplitList.Add(Rec)
                         Next
 
-                        ' A single line writes only the upper cell, so the lower 型式 cell keeps its
+                        ' A single line writes only the upper cell, so the lower 備考２ cell keeps its
                         ' previous value.
                         If SplitList.Count - 1 = 0 Then '単一行の場合
 
                             str1 = Com06.Com06_StrCut(SplitList(0).Trim, 20, "L", False).Trim
-                            SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Dan, m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Retu, str1, blnHasData)
+                            SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu, str1, blnHasData)
                         Else '複数行の場合
 
                             For iLoop = 0 To SplitList.Count - 1
                                 Select Case iLoop
                                     Case 0
                                         str1 = Com06.Com06_StrCut(SplitList(iLoop).Trim, 20, "L", False).Trim
-                                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Dan, m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Retu, str1, blnHasData)
+                                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu, str1, blnHasData)
 
                                     Case 1
                                         str2 = Com06.Com06_StrCut(SplitList(iLoop).Trim, 20, "L", False).Trim
-                                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Dan, m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Retu, str2, blnHasData)
+                                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.BIKOU2).Dan, m_SpdInfo.Fld(fldId.BIKOU2).Retu, str2, blnHasData)
 
                                 End Select
 
@@ -269,12 +269,12 @@ Partial Public Class InventoryEntryForm
                     Else
                         ' Empty input clears only the upper cell as well.
                         str1 = ""
-                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Dan, m_SpdInfo.Fld(ColsFK13.f19_KataSikiNO_Top5).Retu, str1, blnHasData)
+                        SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu, str1, blnHasData)
                     End If
 
-                Case ColsFK13.f20_KataSikiNO_Under5
+                Case fldId.BIKOU2
                     strTgtText = Com06.Com06_StrCut(strTgtText, 20, "L", False).Trim
-                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Dan, m_SpdInfo.Fld(ColsFK13.f20_KataSikiNO_Under5).Retu, strTgtText, blnHasData)
+                    SpdComm.SetCellValue_String(spd1_Main, intRow + m_SpdInfo.Fld(fldId.BIKOU2).Dan, m_SpdInfo.Fld(fldId.BIKOU2).Retu, strTgtText, blnHasData)
 
                 ' A column whose editor has a Tag but no branch here is reported as an error, and
                 ' nothing is written.

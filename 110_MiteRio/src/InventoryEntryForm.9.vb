@@ -671,7 +671,7 @@ Partial Public Class InventoryEntryForm
     ' -------------------------------------
     ' ヘッダ情報を画面にセット()
     ' -------------------------------------
-    Private Function SetHd_FromStruct(ByRef PI_HdNew As StockMovementClass.MovementHeader, ByRef PO_ErrMsg As String) As Integer
+    Private Function SetHd_FromStruct(ByRef PI_HdNew As StockMovementSlips.MovementHeader, ByRef PO_ErrMsg As String) As Integer
 
         ' -255 is returned unless every step succeeds. A failed staff lookup exits with an empty
         ' message, so callers end setup without a message box.

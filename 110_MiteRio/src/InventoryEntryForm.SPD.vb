@@ -34,7 +34,7 @@ Partial Public Class InventoryEntryForm
 
         Dim KjnDataNO As Integer = 0
 
-        Dim GenMst As FKDef.StockControlFlag = Nothing
+        Dim GenMst As FKDef.genmZaikoYouhi = Nothing
 
         Dim MeiSur As Decimal = 0
         Dim MeiJur As Decimal = 0
@@ -185,7 +185,7 @@ Partial Public Class InventoryEntryForm
         Dim SumRec As FK11.gtypFK11RuikeiSum = Nothing
         Dim SumRec2 As FK11.gtypFK11RuikeiSum = Nothing
 
-        Dim GenMst As FKDef.StockControlFlag = Nothing
+        Dim GenMst As FKDef.genmZaikoYouhi = Nothing
 
         Dim HtuSur As Decimal = 0
         Dim HtuJur As Decimal = 0

@@ -84,12 +84,12 @@ Partial Public Class InventoryEntryForm
     '画面項目,グリッド項目に設置されているコントロールの制御値 利用可否を表す(0:利用不可、1:利用可)
     Private m_nKyokaKbn_HinMst As Integer
 
-    Private _voucherManager As StockMovementClass
+    Private _voucherManager As StockMovementSlips
 
     '元伝票
-    Private m_NskOld As StockMovementClass.MovementHeader
+    Private m_NskOld As StockMovementSlips.MovementHeader
     '新伝票(画面へのセットや採番などを行ったデータ)
-    Private m_NskNew As StockMovementClass.MovementHeader
+    Private m_NskNew As StockMovementSlips.MovementHeader
     Private m_Saiban As FK01.typSaiban
 
     '在庫移動元倉庫
@@ -107,7 +107,7 @@ Partial Public Class InventoryEntryForm
     Private m_Bikou() As FK07.gtypFK07Bikou
 
     Private m_MeisaiInput_Hin As FK02.gtypHin_Rec
-    Private m_MeisaiInput_LotNo As FK13Lot.SelectedLot
+    Private m_MeisaiInput_LotNo As FK13Lot.gtypFK13SelLot
     Private m_MeisaiInput_Souko As FK13.gtypFK13SelData
 
     Private m_PreVal As typPreVal

@@ -340,7 +340,7 @@ Partial Public Class ProductionInputForm
                     ' SetSpdFromList loaded.
                     If m_PrdNew.Bd(intRow).Hin_LOT_FL = genmLotFl.Lot Then
 
-                        Dim typSelLot As LotSelection = Nothing
+                        Dim typSelLot As gtypFK13SelLot = Nothing
                         ' Each detail record spans DanSuu spread rows, so the record index is
                         ' scaled to its first spread row. For example, DanSuu 2 and record 3 give
                         ' spread row 6. The lot is applied only when the lot box returns 0; any

@@ -538,7 +538,7 @@ Partial Public Class ProductionInputForm
 
         Dim WW_Ret As Integer
 
-        Dim WW_ZaikoYouhi As FKDef.StockNeedFlag
+        Dim WW_ZaikoYouhi As FKDef.genmZaikoYouhi
         Dim WW_Zaiko As FK11.gtypFK11ZaikoM = Nothing
         Dim WW_Ruikei As FK11.gtypFK11RuikeiSum = Nothing
 
@@ -665,7 +665,7 @@ Partial Public Class ProductionInputForm
 
         Dim WW_Ret As Integer
 
-        Dim WW_ZaikoYouhi As FKDef.StockNeedFlag
+        Dim WW_ZaikoYouhi As FKDef.genmZaikoYouhi
         Dim WW_Zaiko As FK11.gtypFK11ZaikoM = Nothing
         Dim WW_Ruikei As FK11.gtypFK11RuikeiSum = Nothing
         Dim WW_Ruikei_Tan As FK11.gtypFK11RuikeiSum = Nothing

@@ -442,7 +442,7 @@ Partial Public Class ProductionInputForm
             Next
 
             'サブルーチン化された部分の実行
-            Dim PoArg As New FK13Lot.LotSelection
+            Dim PoArg As New FK13Lot.gtypFK13SelLot
             If FK13Lot.ShowSansyo(Me, MyLotWk, PoArg, 0) <> 0 Then Exit Try
 
             ShowLotZaikoBox_for_Hd = 0
@@ -467,7 +467,7 @@ Partial Public Class ProductionInputForm
     ''' クリック時の処理
     ''' </summary>
     ''' <param name="PI_FirstRow">行</param>
-    Private Function ShowLotZaikoBox_for_Bd(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean, ByRef PO_SelLot As FK13Lot.LotSelection, Optional ByVal PI_ShowDisp As Boolean = True) As Integer
+    Private Function ShowLotZaikoBox_for_Bd(ByVal PI_FirstRow As Integer, ByVal PI_CanSelect As Boolean, ByRef PO_SelLot As FK13Lot.gtypFK13SelLot, Optional ByVal PI_ShowDisp As Boolean = True) As Integer
 
         Dim RtnCd As Integer
         Dim ErrMsg = ""

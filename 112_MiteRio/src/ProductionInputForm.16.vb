@@ -520,7 +520,7 @@ Partial Public Class ProductionInputForm
                     typBuzai.Hin_KAZEI_SIRCD = CType(.Item("KAZEI_SIRCD"), String).Trim
                     typBuzai.Hin_TANI_JUR = CType(.Item("TANI_JUR"), Decimal)
                     typBuzai.Hin_HIRI_SUR = CType(.Item("HIRI_SUR"), Decimal)
-                    typBuzai.Hin_ZAIKO_YOUHI = CType(.Item("ZAIKO_YOUHI"), StockNeedFlag)
+                    typBuzai.Hin_ZAIKO_YOUHI = CType(.Item("ZAIKO_YOUHI"), genmZaikoYouhi)
                     typBuzai.Hin_GENKA_HOU = CType(.Item("GENKA_HOU"), genmGenkaHou)
                     typBuzai.Hin_KNG_HSU_FL = CType(.Item("KNG_HSU_FL"), genmKngHsuFl)
 
@@ -549,8 +549,8 @@ Partial Public Class ProductionInputForm
                                     End If
 
                                 Case genmGenkaHou.LastSir,
-                                         genmGenkaHou.Goukei8R,
-                                         genmGenkaHou.Goukei9R
+                                         genmGenkaHou.SoukoMovingAvg,
+                                         genmGenkaHou.MonthAvg
 
                                     If .G_TANKA_FL = "K" Then
                                         .TANKA = CType(dsTarget.Tables(0).Rows(intRow).Item("ZAIKO_JUR_TNK_NUKI"), Decimal)

@@ -49,7 +49,7 @@ Partial Public Class ProductionInputForm
         Dim w_Tanka As Decimal
         Dim w_Irisu As Decimal
         Dim w_Kin As Decimal
-        Dim w_ZaikoYouhiKbn As FKDef.StockNeedFlag
+        Dim w_ZaikoYouhiKbn As FKDef.genmZaikoYouhi
         Dim w_KingakuHasuKbn As FKDef.genmKngHsuFl
         Dim w_Store As FKDef.genmLotFl
 
@@ -111,7 +111,7 @@ Partial Public Class ProductionInputForm
 
                 '"在庫要否"
                 With .Fld(28)
-                    w_ZaikoYouhiKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.StockNeedFlag)
+                    w_ZaikoYouhiKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), FKDef.genmZaikoYouhi)
                 End With
 
                 '"金額端数区分"
@@ -263,7 +263,7 @@ Partial Public Class ProductionInputForm
                     End With
 
                     '"在庫要否"
-                    w_ZaikoYouhiKbn = FKDef.StockNeedFlag.NotNeed
+                    w_ZaikoYouhiKbn = FKDef.genmZaikoYouhi.NotNeed
                     With .Fld(28)
                         SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, w_ZaikoYouhiKbn)
                     End With

@@ -132,7 +132,7 @@ Partial Public Class ProductionInputForm
 
                 End If
                 If wk_LotFl = FKDef.genmLotFl.Lot Then
-                    Dim wk_SelLot_Rec As LotSelection = Nothing
+                    Dim wk_SelLot_Rec As gtypFK13SelLot = Nothing
                     ' A return of 0 means a lot was chosen. With any other result,
                     ' wk_SireLotZankaTnk2 stays 0, so a Lot cost method gives a price of 0.
                     If ShowLotZaikoBox_for_Bd(PI_FirstRow, False, wk_SelLot_Rec, False) = 0 Then
@@ -341,7 +341,7 @@ Partial Public Class ProductionInputForm
             'Lot管理状態の場合
             If SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(25).Dan, m_SpdInfo.Fld(25).Retu) = 1 Then
                 '在庫選択リストを表示
-                Dim wk_SelLot_Rec As LotSelection = Nothing
+                Dim wk_SelLot_Rec As gtypFK13SelLot = Nothing
                 ' As with item entry, a return of 0 means a lot was chosen. Otherwise the row is
                 ' left unchanged.
                 If ShowLotZaikoBox_for_Bd(PI_FirstRow, False, wk_SelLot_Rec, False) = 0 Then

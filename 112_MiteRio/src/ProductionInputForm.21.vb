@@ -16,7 +16,7 @@ Partial Public Class ProductionInputForm
         Dim wInputHinmCd As String
         Dim wSouko As String                '倉庫コード
         Dim wLotFl As FKDef.genmLotFl             'ロットFL
-        Dim wZaikoYouhi As FKDef.StockNeedFlag    '在庫要否
+        Dim wZaikoYouhi As FKDef.genmZaikoYouhi    '在庫要否
         Dim wGenkaHou As FKDef.genmGenkaHou       '原価方法
 
         Try
@@ -27,7 +27,7 @@ Partial Public Class ProductionInputForm
                 wInputHinmCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(2).Dan, .Fld(2).Retu)
                 wSouko = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu)
                 wLotFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(25).Dan, .Fld(25).Retu), FKDef.genmLotFl)
-                wZaikoYouhi = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu), FKDef.StockNeedFlag)
+                wZaikoYouhi = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(28).Dan, .Fld(28).Retu), FKDef.genmZaikoYouhi)
                 wGenkaHou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(29).Dan, .Fld(29).Retu), FKDef.genmGenkaHou)
 
                 '常に入力が必要
@@ -87,7 +87,7 @@ Partial Public Class ProductionInputForm
 
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then                                        '倉庫コード
                             ' The warehouse opens only when the stock flag is Need.
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, (wZaikoYouhi = FKDef.StockNeedFlag.Need)) '在庫要否が要の場合入力可能
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(5).Dan, .Fld(5).Retu, (wZaikoYouhi = FKDef.genmZaikoYouhi.Need)) '在庫要否が要の場合入力可能
                         End If
 
                         ' Lot opens only for a lot-managed item with a non-blank warehouse, read

@@ -529,7 +529,7 @@ Partial Public Class ProductionInputForm
                     prdBd.Hin_LOT_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, (intRow + .Fld(25).Dan), .Fld(25).Retu), genmLotFl)
                     prdBd.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, (intRow + .Fld(26).Dan), .Fld(26).Retu)
                     prdBd.Hin_HIRI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, (intRow + .Fld(27).Dan), .Fld(27).Retu)
-                    prdBd.Hin_ZAIKO_YOUHI = CType(SpdComm.GetCellValue_Integer(spd1_Main, (intRow + .Fld(28).Dan), .Fld(28).Retu), StockNeedFlag)
+                    prdBd.Hin_ZAIKO_YOUHI = CType(SpdComm.GetCellValue_Integer(spd1_Main, (intRow + .Fld(28).Dan), .Fld(28).Retu), genmZaikoYouhi)
                     prdBd.Hin_GENKA_HOU = CType(SpdComm.GetCellValue_Integer(spd1_Main, (intRow + .Fld(29).Dan), .Fld(29).Retu), genmGenkaHou)
                     prdBd.Hin_KNG_HSU_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, (intRow + .Fld(30).Dan), .Fld(30).Retu), genmKngHsuFl)
 

@@ -279,7 +279,7 @@ Partial Public Class ProductionInputForm
                         End Select
                         If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then '倉庫管理使用
                             '明細の商品の在庫管理要否が、要の場合に倉庫の入力は必須
-                            If .Bd(w_Lngi_i).Hin_ZAIKO_YOUHI = FKDef.StockNeedFlag.Need Then
+                            If .Bd(w_Lngi_i).Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                                 ' For stock-managed products only material lines need a warehouse.
                                 ' Other slip types pass with it blank.
                                 If .Bd(w_Lngi_i).SOUKO_CD.Trim = "" Then

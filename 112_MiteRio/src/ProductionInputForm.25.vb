@@ -698,7 +698,7 @@ Partial Public Class ProductionInputForm
 
     End Sub
 
-    Private Sub lblKin_Click(sender As Object, e As EventArgs) Handles lblKin.Click
+    Private Sub lblKin_Click(sender As Object, e As EventArgs) Handles KinLabel.Click
 
     End Sub
 

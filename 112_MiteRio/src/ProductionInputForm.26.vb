@@ -204,7 +204,7 @@ Partial Public Class ProductionInputForm
         Dim Hin_TANI_JUR As Decimal
         Dim Hin_HIRI_SUR As Decimal
         Dim Hin_JUR_TANI_NM As String
-        Dim Hin_ZAIKO_YOUHI As FKDef.StockNeedFlag
+        Dim Hin_ZAIKO_YOUHI As FKDef.genmZaikoYouhi
         Dim Hin_GENKA_HOU As FKDef.genmGenkaHou
         Public Sub Initialize()
             Hd_JDATA_NO = 0
@@ -258,7 +258,7 @@ Partial Public Class ProductionInputForm
             Hin_TANI_JUR = 0
             Hin_HIRI_SUR = 0
             Hin_JUR_TANI_NM = ""
-            Hin_ZAIKO_YOUHI = FKDef.StockNeedFlag.NotNeed
+            Hin_ZAIKO_YOUHI = FKDef.genmZaikoYouhi.NotNeed
             Hin_GENKA_HOU = FKDef.genmGenkaHou.StandardCost
         End Sub
     End Structure

@@ -3,8 +3,6 @@ Partial Public Class ProductionInputForm
 
 #Region "定数宣言"
 
-    ''' <summary>商品マスタ実行ファイル名</summary>
-    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 #End Region
 
 #Region "変数宣言"

@@ -10,8 +10,6 @@ Partial Public Class ProductionInputForm
 #Region "定数宣言"
     '*** 画面機能に関する物 ***
 
-    '*** ﾏｽﾀ保守exe情報 ***
-    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"                  '商品マスタ保守
 #End Region
 
 #Region "構造体宣言"
@@ -495,7 +493,7 @@ EndRtn:
                             End Select
 
                         Case 7  '在庫LOT
-                            Dim dataOld As New FK13Lot.LotSelection
+                            Dim dataOld As New FK13Lot.gtypFK13SelLot
                             e.Handled = True
                             ' F4 and Space both open the lot box here, with no read-only check;
                             ' editFl alone decides whether the choice is applied.

@@ -36,10 +36,10 @@ Partial Public Class ProductionInputForm
                 .DanSuu = 2
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                ' The displayed field count is taken from LOT_NO_SUB, so every displayed field
-                ' must be a fldId member that comes before LOT_NO_SUB.
-                .FldCnt_Dsp = fldId.LOT_NO_SUB
-                .FldCnt_All = fldId.Max_Cnt
+                ' The displayed field count is taken from MEI_SEQ, so every displayed field
+                ' must be a fldId member that comes before MEI_SEQ.
+                .FldCnt_Dsp = fldId.MEI_SEQ
+                .FldCnt_All = fldId.Count_All
                 ReDim .Fld(.FldCnt_All - 1)
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
@@ -47,8 +47,8 @@ Partial Public Class ProductionInputForm
 
 
             Dim fldCnt As Integer = 0
-            ' This loop covers fldId values 0 to CHECK_MK, and the second loop covers LOT_NO_SUB
-            ' to Max_Cnt - 1. A fldId member outside both ranges is never initialized. A member
+            ' This loop covers fldId values 0 to CHECK_MK, and the second loop covers MEI_SEQ
+            ' to Count_All - 1. A fldId member outside both ranges is never initialized. A member
             ' inside a range but without a Case makes the function return RTN_ERR.
             Do While fldCnt <= fldId.CHECK_MK
                 With m_SpdInfo.Fld(fldCnt)
@@ -62,22 +62,22 @@ Partial Public Class ProductionInputForm
                     .CanEditAsNewRow = False
 
                     Select Case fldCnt
-                        Case fldId.HAIFU_CHK
+                        Case fldId.DelChk
                             .Retu = 0
                             .Dan = 0
-                            ' HAIFU_CHK spans both tiers of column 0, so no other field may use
+                            ' DelChk spans both tiers of column 0, so no other field may use
                             ' Retu 0. IsSkip keeps the cursor off it.
                             .RowSpan = 2
                             .IsSkip = True
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        Case fldId.DENKU_CD
+                        Case fldId.DENKU_RM
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                            ' CanEditAsNewRow is True only for DENKU_CD, HIN_CD, BIKOU, BIKOU2 and
+                            ' CanEditAsNewRow is True only for DENKU_RM, HIN_CD, BIKOU, BIKOU2 and
                             ' CHECK_MK. Every other field keeps the False set above.
                             .CanEditAsNewRow = True
 
@@ -121,7 +121,7 @@ Partial Public Class ProductionInputForm
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.LOT_EDA_NO
+                        Case fldId.LOT_RENBAN
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
@@ -229,8 +229,8 @@ Partial Public Class ProductionInputForm
             ' column right after the last displayed column.
             iWorkDan = -1
 
-            fldCnt = fldId.LOT_NO_SUB
-            Do While fldCnt <= fldId.Max_Cnt - 1
+            fldCnt = fldId.MEI_SEQ
+            Do While fldCnt <= fldId.Count_All - 1
                 iWorkDan = iWorkDan + 1
 
                 ' Hidden fields are packed two to a column. The first goes to (ColCnt_Dsp, 0), the
@@ -250,48 +250,48 @@ Partial Public Class ProductionInputForm
                     .CanEditAsNewRow = False
 
                     Select Case fldCnt
-                        Case fldId.LOT_NO_SUB
+                        Case fldId.MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.HIN_NM2
+                        Case fldId.DENKU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.HIN_NM3
+                        Case fldId.HIN_SYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.IRISU_CO
+                        Case fldId.HIN_SYU_BNR
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.LOT_FL
+                        Case fldId.Hin_LOT_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmLotFl.Normal
 
-                        Case fldId.JUR_CL
+                        Case fldId.Hin_TANI_JUR
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.SUR_CL
+                        Case fldId.Hin_HIRI_SUR
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.KEEP_KBN
+                        Case fldId.Hin_ZAIKO_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER
-                            .ValueAsNewRow = FKDef.StockNeedFlag.NotNeed
+                            .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
 
-                        Case fldId.GENKA_HOUHOU
+                        Case fldId.Hin_GENKA_HOU
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
 
-                        Case fldId.KNG_HSU_FL
+                        Case fldId.Hin_KNG_HSU_FL
                             '← 20191230 「D26：全項目の標準金額再計算(GM_HIN_K)」プロシージャ新設に伴い追加
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = FKDef.genmKngHsuFl.Down
 
-                        Case fldId.MAKER_NM
+                        Case fldId.LOT_IN_YMD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 

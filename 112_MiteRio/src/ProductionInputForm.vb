@@ -152,12 +152,12 @@ Partial Public Class ProductionInputForm
     ''' </summary>
     Private m_Hinsyu() As FK07.gtypFK07Hinsyu
     Private m_Tani() As FK07.gtypFK07Tani
-    Private m_Bikou() As FK07.RemarkRecord
+    Private m_Bikou() As FK07.gtypFK07Bikou
 
     '行一致（前行コピー）登録用データ
     Private m_MeisaiInput_Hin As FK02.gtypHin_Rec                 '品名   検索メニューでセットした品名情報
     Private m_MeisaiInput_Souko As FK13.gtypFK13SelData           '倉庫   検索メニューでセットした倉庫情報
-    Private m_MeisaiInput_LotNo As FK13Lot.LotSelection         'ロット番号   検索メニューでセットしたロット番号
+    Private m_MeisaiInput_LotNo As FK13Lot.gtypFK13SelLot         'ロット番号   検索メニューでセットしたロット番号
 
     Private m_PreVal As typPreVal
 

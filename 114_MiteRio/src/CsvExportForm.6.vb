@@ -18,7 +18,7 @@ Partial Public Class CsvExportForm
         wkItem.fldEnmNo = PI_fldEnmNo
         wkItem.fldEnmNm = PI_fldEnmNo.ToString
 
-        ' Fields with no Case here, such as Fix, are still added below, with both lists empty.
+        ' Fields with no Case here, such as Kotei, are still added below, with both lists empty.
         Select Case PI_fldEnmNo
             ' Both orders select the same two columns. Only the colNmSQL order differs, and it
             ' follows the order in the enum name.
@@ -335,7 +335,7 @@ Partial Public Class CsvExportForm
                 Me.spd1_Sheet1.Cells(wkRow, 1).Text = wkFmt.itemList(wkRow).naiyouJpn			'内容選択
                 Me.spd1_Sheet1.Cells(wkRow, 2).Text = wkFmt.itemList(wkRow).koteiMoji			'項目名設定[HBまたは固定]
                 ' Here a zero fldEnmNo unlocks the caption cell. The double-click handler checks
-                ' DeliveryField.Fix instead, so both tests must pick out the same rows.
+                ' DeliveryField.Kotei instead, so both tests must pick out the same rows.
                 If wkFmt.itemList(wkRow).fldEnmNo = 0 Then
                     ' A cell-level Locked setting overrides the column lock set above, so only
                     ' these rows become editable.
@@ -382,7 +382,7 @@ Partial Public Class CsvExportForm
             ' Ignores double-clicks on the row header or on any row other than the active one.
             If Me.ItemSpread.ActiveSheet.ActiveRowIndex <> e.Row Then Return
             Select Case e.Column
-                Case enmColMeisai.NaiyouJpn
+                Case enmSpdCol.Naiyou
                     Using fm As New FRM_FK31_002
                         'フォームで選択できる項目及び内容を渡す
                         fm.m_naiyouJpnList = New List(Of String)
@@ -412,8 +412,8 @@ Partial Public Class CsvExportForm
                             Me.spd1_Sheet1.Cells(e.Row, e.Column).Text = wkItem.naiyouJpn
                             '納品書(請求書)の場合　「固定文字」を選択した場合、項目名は入力可能とする
                             '納品書(請求書)の場合  それ以外を選択した場合、項目名はクリアし入力不可能にする 
-                            If (m_targetData = genmFK31_target.Seiqsyo AndAlso wkItem.fldEnmNo = DeliveryField.Fix) Or
-                               (m_targetData = genmFK31_target.All AndAlso wkItem.fldEnmNo = DeliveryField.Fix) Then
+                            If (m_targetData = genmFK31_target.Seiqsyo AndAlso wkItem.fldEnmNo = DeliveryField.Kotei) Or
+                               (m_targetData = genmFK31_target.Nouhin AndAlso wkItem.fldEnmNo = DeliveryField.Kotei) Then
                                 Me.spd1_Sheet1.Cells(e.Row, 2).Locked = False						'[内容選択]が"固定文字"の場合のみ[項目名設定[HBまたは固定]]をアクティブにする
                                 Me.spd1_Sheet1.Cells(e.Row, 2).BackColor = Color.White				'変換ファイルの固定文字を開いた時はゴミが入っている。
                             Else

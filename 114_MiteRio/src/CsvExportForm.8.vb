@@ -56,24 +56,24 @@ Partial Public Class CsvExportForm
 
 						'得意先設定SQL=0個の場合は列名空で呼ばれるため、直接判断
 						Select Case extItem.fldEnmNo
-							Case enmFld_CMN.Koteimoji
+							Case DeliveryField.Kotei
 								'固定文字
 								csvLine &= extItem.koteiMoji
 
-							Case enmFld_CMN.Renban_Den
+							Case DeliveryField.Renban_Den
 								'連番（伝票ｰ行）
 								csvLine &= getDrStr(DeliveryField.Renban_Den.ToString, drNouhinMei)
 
-							Case enmFld_CMN.Today
+							Case DeliveryField.TodayYmd
 								'スクリプト実行日時(納品書発行日時)
 								csvLine &= Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
 
-							Case enmFld_CMN.TantoCd_Nm,
-								 enmFld_CMN.TokskCd_Nm,
-								 enmFld_CMN.ZeiKmtis_Nm,
-								 enmFld_CMN.TorhkCd_Nm
+							Case DeliveryField.DenYmd_TokskCd,
+								 DeliveryField.TokskCd_DenYmd,
+								 DeliveryField.DenNo_TokskCd,
+								 DeliveryField.TokskCd_DenNo
 								'上記の処理増えていくのであればCaseを
-								'enmFld_CMN.TantoCd_Nm, enmFld_CMN.TokskCd_Nmのように追記する。
+								'DeliveryField.DenYmd_TokskCd, DeliveryField.TokskCd_DenYmdのように追記する。
 								'-------------------------------------------------------------
 								'●●コード・ ●●名称
 								Dim colNmCd As String = extItem.colNmSQL(0)
@@ -89,7 +89,7 @@ Partial Public Class CsvExportForm
 
 							' A line at any other rate writes "0", so each rate column holds only
 							' its own amounts.
-							Case DeliveryField.Dst_Zei_10
+							Case DeliveryField.UriBd_Zeioff_10
 								'対象の消費税率が１０％時に表示する
 								If getDrDec("MEI_ZEIRIT", drNouhinMei) = 10 Then
 									csvLine &= getDrStr(extItem.colNmSQL(0), drNouhinMei)
@@ -97,7 +97,7 @@ Partial Public Class CsvExportForm
 									csvLine &= "0"
 								End If
 
-							Case DeliveryField.Dst_Zei_8
+							Case DeliveryField.UriBd_Zeioff_8kei
 								'対象の消費税率が８％（軽減税率）時に表示する
 								If getDrDec("MEI_ZEIRIT", drNouhinMei) = 8 AndAlso
 								   getDrStr("KAZEI_CD", drNouhinMei) = "A3" Then
@@ -106,7 +106,7 @@ Partial Public Class CsvExportForm
 									csvLine &= "0"
 								End If
 
-							Case DeliveryField.Dst_Zei_0
+							Case DeliveryField.UriBd_Zeioff_0
 								'対象の消費税率が非課税時に表示する
 								If getDrDec("MEI_ZEIRIT", drNouhinMei) = CDec(0) Then
 									csvLine &= getDrStr(extItem.colNmSQL(0), drNouhinMei)
@@ -115,7 +115,7 @@ Partial Public Class CsvExportForm
 								End If
 
 
-							Case DeliveryField.KazeiKMTIS_CD_NM
+							Case DeliveryField.UriBd_KazeiRm_Zeirit
 								' With no tax code the field stays empty instead of a lone space.
 								If getDrStr("KAZEI_CD", drNouhinMei) = "" Then
 									csvLine &= ""
@@ -124,8 +124,8 @@ Partial Public Class CsvExportForm
 									csvLine &= getDrStr(extItem.colNmSQL(0), drNouhinMei) & " " & getDrStr(extItem.colNmSQL(1), drNouhinMei)
 								End If
 
-							Case DeliveryField.Den_Bik,
-								 DeliveryField.Hnm_Bik
+							Case DeliveryField.UriHd_Memo,
+								 DeliveryField.UriBd_Bikou
 								'備考の前方と後方のReplaceに失敗するので
 								Dim colNm As String = extItem.colNmSQL(0)
 								wkStr = getDrStr(colNm, drNouhinMei).Replace(vbCrLf, "")
@@ -541,7 +541,7 @@ Partial Public Class CsvExportForm
 				' stays DBNull.
 				If Not IsDBNull(drNouhinMei("TAX_PROC_FL")) Then
 
-					If CInt(drNouhinMei("TAX_PROC_FL")) = enmTax_ProcFl.NickOrSimeTaxZeiKomi Then
+					If CInt(drNouhinMei("TAX_PROC_FL")) = FKDef.genmTaxProcFl.DenUti Then
 
 						drNouhinMei(enmFld_Seq.UriBd_ZeiKomi.ToString) = drNouhinMei("MEI_KIN")
 

@@ -617,7 +617,7 @@ Partial Public Class CsvExportForm
         End If
 
         '締日を日付に変換
-        dd = Com06.Com06_ToDate(Com06.Com06_99toDD(PI_SimeYmd), False)
+        dd = Com06.Com06_ToDate(Com06.Com06_99toDD(PI_SimeYmd), Com06.DATESTR_TYPE.YMD)
         ' 支払（回収）日取得し、YYYYMMで取得
         dd = dd.AddMonths(CInt(dtRows(0).Item("KAISYU_MON_1")))
 

@@ -120,7 +120,7 @@ Module MDL_F01_Hin
     Private m_clsHin As CLS_M52_Hin = Nothing
 
     '事業所
-    Private m_clsJigyou As CLS_M20_Jigyou = Nothing
+    Private m_clsJigyou As OfficeRepository = Nothing
 
     '課税区分
     Private m_clsKazei As CLS_M01_Kazei = Nothing
@@ -129,7 +129,7 @@ Module MDL_F01_Hin
     Private m_clsSouko As CLS_M50_Souko = Nothing
 
     '商品分類マスタ
-    Private m_clsHinBnr As CLS_M51_HinBnr = Nothing
+    Private m_clsHinBnr As ProductClassRepository = Nothing
 
     '得意先マスタ
     Private m_clsToksk As CLS_M32_Toksk = Nothing
@@ -138,7 +138,7 @@ Module MDL_F01_Hin
     Private m_clsSirsk As CLS_M42_Sirsk = Nothing
 
     '事業所マスタ一覧
-    Private m_lstJigyou As New List(Of CLS_M20_Jigyou.gtypJigyou)
+    Private m_lstJigyou As New List(Of OfficeRepository.OfficeRecord)
 
     '倉庫マスタ一覧
     Private m_lstSouko As New List(Of CLS_M50_Souko.gtypSouko)
@@ -156,7 +156,7 @@ Module MDL_F01_Hin
     Private m_lstHinBnr6 As New List(Of MstDef.gtypBnr)
 
     '商品種別マスタ一覧
-    Private m_lstHinSyu As New List(Of CLS_M62_HinSyu.gtypHinSyu)
+    Private m_lstHinSyu As New List(Of ProductTypeRepository.ProductTypeRecord)
 
     '課税区分一覧
     Private m_lstKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
@@ -345,7 +345,7 @@ Module MDL_F01_Hin
             End If
 
             '商品分類１読込
-            m_clsHinBnr = New CLS_M51_HinBnr(gcnnMain)
+            m_clsHinBnr = New ProductClassRepository(gcnnMain)
             Rtn = m_clsHinBnr.GetHinBnr("1", m_lstHinBnr1, PO_ErrMsg)
             If Rtn < 0 Then Exit Try
 
@@ -502,7 +502,7 @@ Module MDL_F01_Hin
                 ' If an ID appears twice in m_arrID, the loader is called again.
                 Select Case m_arrID(i)
                     Case MyId.JIGYOU_CD '事業所コード
-                        m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
+                        m_clsJigyou = New OfficeRepository(gcnnMain)
                         If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < 0 Then Exit Try
 
                     Case MyId.TOKSK_CD '得意先コード
@@ -741,7 +741,7 @@ Module MDL_F01_Hin
                         If KomokuValue <> "" Then
                             Dim Exist As Boolean = False
                             For ii As Integer = 0 To m_lstJigyou.Count - 1
-                                If m_lstJigyou(ii).CD.Trim = KomokuValue Then
+                                If m_lstJigyou(ii).Code.Trim = KomokuValue Then
                                     Exist = True
                                     Exit For
                                 End If
@@ -759,7 +759,7 @@ Module MDL_F01_Hin
                         If KomokuValue <> "" Then
                             Dim Exist As Boolean = False
                             For ii As Integer = 0 To m_lstSouko.Count - 1
-                                If m_lstSouko(ii).CD.Trim = KomokuValue Then
+                                If m_lstSouko(ii).Code.Trim = KomokuValue Then
                                     Exist = True
                                     Exit For
                                 End If

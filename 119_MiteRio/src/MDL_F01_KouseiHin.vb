@@ -30,7 +30,7 @@ Module MDL_F01_KouseiHin
         ' Stays -255 on every early exit, which the caller and the Finally block treat as failure.
         Dim intRtn As Integer = -255
         Dim blnStartTran As Boolean = False
-        Dim myStruct As New CLS_M59_Kousei.gtypKouseiHd
+        Dim myStruct As New CLS_M59_Kousei.BomHeader
 
         Dim arrDatas = New List(Of String)
 
@@ -84,7 +84,7 @@ Module MDL_F01_KouseiHin
 
                 ' The first data row supplies both the header key and the first detail line.
                 If arrDatas.Count = 0 Then
-                    myStruct = New CLS_M59_Kousei.gtypKouseiHd
+                    myStruct = New CLS_M59_Kousei.BomHeader
                     myStruct.Initialize()
                     If CheckDataLine_Hd(arrLines(i), myStruct, PO_ErrMsg) <> 0 Then
                         ' i is 0-based, so i + 1 gives the 1-based line number shown to the user.
@@ -105,7 +105,7 @@ Module MDL_F01_KouseiHin
                         ' Assumes the completed-product code is the first column: the group key is
                         ' the text before the first separator. Consecutive rows with the same key
                         ' form one record.
-                        strKeyHd = strWork.Substring(0, strWork.IndexOf(Chr(vbKeyTab)))
+                        strKeyHd = strWork.Substring(0, strWork.IndexOf(Chr(Keys.Tab)))
                     Else
                         strKeyHd = strWork.Substring(0, strWork.IndexOf(Chr(44)))
                     End If
@@ -119,7 +119,7 @@ Module MDL_F01_KouseiHin
                             GoTo Catch_Ward
                         End If
 
-                        myStruct = New CLS_M59_Kousei.gtypKouseiHd
+                        myStruct = New CLS_M59_Kousei.BomHeader
                         myStruct.Initialize()
                         If CheckDataLine_Hd(arrLines(i), myStruct, PO_ErrMsg) <> 0 Then
                             PO_ErrMsg = CStr(i + 1) & "行目" & vbCrLf & PO_ErrMsg
@@ -235,7 +235,7 @@ Catch_Ward:
     ''' ヘッダーの１行を判定して構造体にセットします
     ''' </summary>
     Private Function CheckDataLine_Hd(ByVal PI_Line As String,
-                                    ByRef PO_Struct As CLS_M59_Kousei.gtypKouseiHd,
+                                    ByRef PO_Struct As CLS_M59_Kousei.BomHeader,
                                     ByRef PO_ErrMsg As String) As Integer
         Dim intRtn As Integer
 
@@ -249,7 +249,7 @@ Catch_Ward:
 
             Dim arrItem As String() = Nothing
             If m_txtSeparator = 0 Then
-                arrItem = PI_Line.Split(Chr(vbKeyTab))
+                arrItem = PI_Line.Split(Chr(Keys.Tab))
             Else
                 arrItem = PI_Line.Split(",")
             End If
@@ -332,11 +332,11 @@ Catch_Ward:
             ' An existing record keeps its TRK_YMD. A new one gets TRK_YMD and MNT_YMD from server
             ' time.
             If m_existMyRec = True Then
-                PO_Struct.MNT_YMD = gcnnMain.GetSvrTime(False)
+                PO_Struct.ModifiedDate = gcnnMain.GetSvrTime(False)
                 PO_Struct.INPMAN = gstrInpMan
             Else
-                PO_Struct.MNT_YMD = gcnnMain.GetSvrTime(False)
-                PO_Struct.TRK_YMD = gcnnMain.GetSvrTime(False)
+                PO_Struct.ModifiedDate = gcnnMain.GetSvrTime(False)
+                PO_Struct.RegisteredDate = gcnnMain.GetSvrTime(False)
                 PO_Struct.INPMAN = gstrInpMan
             End If
 
@@ -357,7 +357,7 @@ Catch_Ward:
     ''' 明細の1行を判定して構造体にセットします
     ''' </summary>
     Private Function CheckDataLine_Bd(ByVal PI_Line As String,
-                                    ByRef PO_Struct As CLS_M59_Kousei.gtypKouseiHd,
+                                    ByRef PO_Struct As CLS_M59_Kousei.BomHeader,
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim strItemName As String
@@ -373,7 +373,7 @@ Catch_Ward:
 
             Dim arrItem As String() = Nothing
             If m_txtSeparator = 0 Then
-                arrItem = PI_Line.Split(Chr(vbKeyTab))
+                arrItem = PI_Line.Split(Chr(Keys.Tab))
             Else
                 arrItem = PI_Line.Split(",")
             End If
@@ -418,7 +418,7 @@ Catch_Ward:
                             GoTo Catch_Ward
                         End If
 
-                        myStruct.HIN_CD = strItem
+                        myStruct.ItemCode = strItem
 
                     Case MyId.SUR
                         strItemName = "構成数量 (" & CStr(intCol + 1) & "列目) "
@@ -433,7 +433,7 @@ Catch_Ward:
                             PO_ErrMsg = strItemName & "が範囲外です(指定可能範囲　0～" & 9999999D & ")     値 = " & strItem
                             GoTo Catch_Ward
                         End If
-                        myStruct.SUR = CDec(strItem)
+                        myStruct.Quantity = CDec(strItem)
                     Case Else
                         PO_ErrMsg = "指定された項目IDが見つかりません ID=" & CStr(m_arrID(intCol))
                         GoTo Catch_Ward
@@ -446,9 +446,9 @@ Catch_Ward:
             myStruct.KANSEIHIN_CD = PO_Struct.KANSEIHIN_CD
             ' Line numbers start at 1 in file order within the group. The third row of a product
             ' gets LINE_NO 3.
-            myStruct.LINE_NO = PO_Struct.bd.Count + 1
+            myStruct.LINE_NO = PO_Struct.Lines.Count + 1
             myStruct.KOUSEI_FL = PO_Struct.KOUSEI_FL
-            PO_Struct.bd.Add(myStruct)
+            PO_Struct.Lines.Add(myStruct)
 
 
             intRtnCode = 0
@@ -468,7 +468,7 @@ Catch_Ward:
     ''' Writes one completed product with all of its collected detail lines inside the open
     ''' transaction.
     ''' </summary>
-    Private Function Kousin(ByRef PI_Struct As CLS_M59_Kousei.gtypKouseiHd, ByRef PO_ErrMsg As String) As Integer
+    Private Function Kousin(ByRef PI_Struct As CLS_M59_Kousei.BomHeader, ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255
 

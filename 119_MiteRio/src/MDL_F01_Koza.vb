@@ -361,9 +361,9 @@ PROC_EXIT:
                     Case MyId.KOZA_SYU
                         ' The comparison is against the enum values as text, so an empty value is
                         ' rejected and the column is required whenever it is mapped.
-                        If (Dat <> CStr(genmKozaSyu.kbnFutu) And
-                            Dat <> CStr(genmKozaSyu.kbnToza)) Then
-                            PO_ErrMsg = "口座種別 (" & CStr(ii + 1) & "列目) に " & CStr(genmKozaSyu.kbnFutu) & "," & CStr(genmKozaSyu.kbnToza) & " 以外の値が指定されています     値 = " & Dat
+                        If (Dat <> CStr(genmKozaSyu.Futu) And
+                            Dat <> CStr(genmKozaSyu.Toza)) Then
+                            PO_ErrMsg = "口座種別 (" & CStr(ii + 1) & "列目) に " & CStr(genmKozaSyu.Futu) & "," & CStr(genmKozaSyu.Toza) & " 以外の値が指定されています     値 = " & Dat
                             GoTo PROC_EXIT
                         End If
 

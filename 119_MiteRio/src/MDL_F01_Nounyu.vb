@@ -51,13 +51,13 @@ Module MDL_F01_Nounyu
     ''' Created for each import in GetMasterList_NeedAlways on the shared connection gcnnMain.
     ''' </summary>
     Private m_clsNounyu As CLS_M33_Nounyu             '納入先クラス
-    Private m_clsJigyou As CLS_M20_Jigyou             '事業所クラス
+    Private m_clsJigyou As OfficeRepository             '事業所クラス
     Private m_clsToksk As CLS_M32_Toksk               '得意先クラス
     ''' <summary>
     ''' Filled only when the matching code column is selected; otherwise it stays empty and is never
     ''' read.
     ''' </summary>
-    Private m_lstJigyou As New List(Of CLS_M20_Jigyou.gtypJigyou)   '事業所一覧（入力チェック用）
+    Private m_lstJigyou As New List(Of OfficeRepository.OfficeRecord)   '事業所一覧（入力チェック用）
     Private m_lstToksk As New List(Of CLS_M32_Toksk.gtypToksk)     '得意先一覧（入力チェック用）
     ''' <summary>
     ''' CheckDataLine sets this for each row through the code column, and Kousin reads it for that
@@ -293,7 +293,7 @@ Module MDL_F01_Nounyu
                         End If
                     Case CInt(MyId.JIGYOU_CD)
                         '事業所クラス
-                        m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
+                        m_clsJigyou = New OfficeRepository(gcnnMain)
                         If m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg) < 0 Then
                             Exit Try
                         End If
@@ -644,7 +644,7 @@ Module MDL_F01_Nounyu
                             ' 入力チェック(単体)
                             blnExistsValue = False
                             For lngIndex As Integer = 0 To m_lstJigyou.Count - 1
-                                If m_lstJigyou(lngIndex).CD.Trim = strTrim Then
+                                If m_lstJigyou(lngIndex).Code.Trim = strTrim Then
                                     blnExistsValue = True
                                     Exit For
                                 End If
@@ -667,11 +667,11 @@ Module MDL_F01_Nounyu
                         ' 使用区分
                         '-----------------------------------------------------------
                         ' 入力チェック（単体）
-                        If strTrim <> CStr(FKDef.genmSiyoKbn.genmSiyoKbn_No) And
-                           strTrim <> CStr(FKDef.genmSiyoKbn.genmSiyoKbn_Yes) Then
+                        If strTrim <> CStr(FKDef.genmSiyoKbn.SiyoOff) And
+                           strTrim <> CStr(FKDef.genmSiyoKbn.SiyoOn) Then
                             PO_ErrMsg = "使用区分" & " (" & CStr(ii + 1) & "列目) " &
-                                        "に " & CStr(FKDef.genmSiyoKbn.genmSiyoKbn_No) & "," &
-                                                CStr(FKDef.genmSiyoKbn.genmSiyoKbn_Yes) & " 以外の値が指定されています" &
+                                        "に " & CStr(FKDef.genmSiyoKbn.SiyoOff) & "," &
+                                                CStr(FKDef.genmSiyoKbn.SiyoOn) & " 以外の値が指定されています" &
                                         "     値 = " & CStr(strTrim)
                             Exit Try
                         End If
@@ -806,14 +806,14 @@ Module MDL_F01_Nounyu
                         lvi.Text = "住所２"
                         lvi.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
                     Case CInt(MyId.ADR3)                         ' 住所３         |100  |    | ID_ADR3      |
-                        If gunyGAIKOKU_RIYO <> FKDef.genmGaikokuRiyo1.genmGaikokuRiyo_No Then
+                        If gunyGAIKOKU_RIYO <> FKDef.genmKyokaKbn.Nasi Then
                             lvi.Text = "住所３"
                             lvi.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
                         Else
                             Continue For
                         End If
                     Case CInt(MyId.ADR4)                         ' 住所４         |100  |    | ID_ADR4      |
-                        If gunyGAIKOKU_RIYO <> FKDef.genmGaikokuRiyo1.genmGaikokuRiyo_No Then
+                        If gunyGAIKOKU_RIYO <> FKDef.genmKyokaKbn.Nasi Then
                             lvi.Text = "住所４"
                             lvi.ToolTipText &= vbCrLf & 100 & " ﾊﾞｲﾄまで"
                         Else

@@ -12,7 +12,7 @@ Imports System.Text
 Module MDL_F01_Sirsk
 
     Private m_clsSirsk As CLS_M42_Sirsk
-    Private m_clsJigyou As CLS_M20_Jigyou
+    Private m_clsJigyou As OfficeRepository
     Private m_clsKaisyu As CLS_M23_Kaisyu
     Private m_clsKoza As CLS_M24_Koza
     Private m_clsTiku As CLS_M27_Tiku
@@ -21,7 +21,7 @@ Module MDL_F01_Sirsk
     Private m_clsTuka As CLS_M65_Tuka = Nothing
     Private m_clsSirskBnr As CLS_M41_SirskBnr
 
-    Private m_lstJigyou As New List(Of CLS_M20_Jigyou.gtypJigyou)
+    Private m_lstJigyou As New List(Of OfficeRepository.OfficeRecord)
     Private m_lstKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
     Private m_lstKoza As New List(Of CLS_M24_Koza.gtypKoza)
     Private m_lstTiku As New List(Of MstDef.gtypBnr)
@@ -445,7 +445,7 @@ Module MDL_F01_Sirsk
 
                     Case MyId.JIGYOU_CD
                         '# 事業所マスタ
-                        m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
+                        m_clsJigyou = New OfficeRepository(gcnnMain)
                         intRtn = m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg)
                         If intRtn < RTN_OK Then Exit Try
 
@@ -875,10 +875,10 @@ Module MDL_F01_Sirsk
                         ' refused even where 1 is valid. Only after this check does CType turn the
                         ' digits into the enum value. The same text comparison applies to every
                         ' enum column below.
-                        If strVal <> CStr(genmSimeType.Month) And _
-                           strVal <> CStr(genmSimeType.Week) And _
-                           strVal <> CStr(genmSimeType.Upai) Then
-                            PO_ErrMsg = "締切形式 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSimeType.Month) & "," & CStr(genmSimeType.Week) & "," & CStr(genmSimeType.Upai) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmSimeType.Tuki) And _
+                           strVal <> CStr(genmSimeType.Syu) And _
+                           strVal <> CStr(genmSimeType.Tudo) Then
+                            PO_ErrMsg = "締切形式 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSimeType.Tuki) & "," & CStr(genmSimeType.Syu) & "," & CStr(genmSimeType.Tudo) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
                         PO_Struct.SIME_TYPE = CType(strVal, genmSimeType)
@@ -995,19 +995,19 @@ Module MDL_F01_Sirsk
                     Case MyId.GENKAKE_FL
                         fldNm = "現掛区分 (" & CStr(LoopID + 1) & "列目) "
 
-                        If strVal <> CStr(genmGenKakeFl.eSirGenkin) And _
-                           strVal <> CStr(genmGenKakeFl.eSirKake) And _
-                           strVal <> CStr(genmGenKakeFl.eSirMaebarai) Then
-                            PO_ErrMsg = fldNm & "に " & CStr(genmGenKakeFl.eSirGenkin) & "," & CStr(genmGenKakeFl.eSirKake) & "," & CStr(genmGenKakeFl.eSirMaebarai) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmGenKakeFl.Cash) And _
+                           strVal <> CStr(genmGenKakeFl.Kake) And _
+                           strVal <> CStr(genmGenKakeFl.Mae) Then
+                            PO_ErrMsg = fldNm & "に " & CStr(genmGenKakeFl.Cash) & "," & CStr(genmGenKakeFl.Kake) & "," & CStr(genmGenKakeFl.Mae) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
 
                         PO_Struct.GENKAKE_FL = CType(strVal, genmGenKakeFl)
 
                     Case MyId.TESUURYO_FL
-                        If strVal <> CStr(genmTesuuryoFL.Toho) And _
-                           strVal <> CStr(genmTesuuryoFL.Sakata) Then
-                            PO_ErrMsg = "手数料負担区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmTesuuryoFL.Toho) & "," & CStr(genmTesuuryoFL.Sakata) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmTesuuryoFL.Touhou) And _
+                           strVal <> CStr(genmTesuuryoFL.Senpou) Then
+                            PO_ErrMsg = "手数料負担区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmTesuuryoFL.Touhou) & "," & CStr(genmTesuuryoFL.Senpou) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
 
@@ -1029,9 +1029,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.TEGATA_SITE = CInt(strVal)
 
                     Case MyId.SIRSK_SYUBETU   '仕入先種別
-                        If strVal <> CStr(genmSirskSyubetu.SirSk) And _
+                        If strVal <> CStr(genmSirskSyubetu.Common) And _
                            strVal <> CStr(genmSirskSyubetu.Jisya) Then
-                            PO_ErrMsg = "仕入先種別 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSirskSyubetu.SirSk) & "," &
+                            PO_ErrMsg = "仕入先種別 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSirskSyubetu.Common) & "," &
                                                                                         CStr(genmSirskSyubetu.Jisya) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
@@ -1125,12 +1125,12 @@ Module MDL_F01_Sirsk
                     Case MyId.KNG_HSU_FL
                         ' Besides the three enum members, the literals 11 and 12 are accepted, and
                         ' CType stores them in the enum field as they are.
-                        If strVal <> CStr(genmKngHsuFl.eKngSitagiri) And _
-                           strVal <> CStr(genmKngHsuFl.eKngKiriage) And _
-                           strVal <> CStr(genmKngHsuFl.eKngSiSyaGonyuu) And _
+                        If strVal <> CStr(genmKngHsuFl.Down) And _
+                           strVal <> CStr(genmKngHsuFl.Up) And _
+                           strVal <> CStr(genmKngHsuFl.UpDown) And _
                            strVal <> CStr(11) And _
                            strVal <> CStr(12) Then
-                            PO_ErrMsg = "金額端数区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmKngHsuFl.eKngSitagiri) & "," & CStr(genmKngHsuFl.eKngKiriage) & "," & CStr(genmKngHsuFl.eKngSiSyaGonyuu) & "," & CStr(11) & "," & CStr(12) & " 以外の値が指定されています" & "     値 = " & strVal
+                            PO_ErrMsg = "金額端数区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmKngHsuFl.Down) & "," & CStr(genmKngHsuFl.Up) & "," & CStr(genmKngHsuFl.UpDown) & "," & CStr(11) & "," & CStr(12) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
 
@@ -1140,7 +1140,7 @@ Module MDL_F01_Sirsk
                         If strVal <> "" Then
                             bolFind = False
                             For intCnt = 0 To m_lstJigyou.Count - 1
-                                If m_lstJigyou(intCnt).CD.Trim = strVal Then
+                                If m_lstJigyou(intCnt).Code.Trim = strVal Then
                                     bolFind = True
                                     Exit For
                                 End If
@@ -1164,7 +1164,7 @@ Module MDL_F01_Sirsk
                         End If
                         bolFind = False
                         For intCnt = 0 To m_lstTanto.Count - 1
-                            If m_lstTanto(intCnt).CD.Trim = strVal Then
+                            If m_lstTanto(intCnt).Code.Trim = strVal Then
                                 bolFind = True
                                 Exit For
                             End If
@@ -1176,9 +1176,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.EIG_TNT_CD = strVal
 
                     Case MyId.GAIKOKU_FL
-                        If strVal <> CStr(genmGaikokuFl.eNaiKoku) And
-                           strVal <> CStr(genmGaikokuFl.eKaiGai) Then
-                            PO_ErrMsg = "国内/海外区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmGaikokuFl.eNaiKoku) & "," & CStr(genmGaikokuFl.eKaiGai) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmGaikokuFl.Uti) And
+                           strVal <> CStr(genmGaikokuFl.Soto) Then
+                            PO_ErrMsg = "国内/海外区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmGaikokuFl.Uti) & "," & CStr(genmGaikokuFl.Soto) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
 
@@ -1299,9 +1299,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.SIHSK_CD = strVal
 
                     Case MyId.TKA_SYURUI      '単価種類
-                        If strVal <> CStr(genmSirskTkaSyurui.HjSirSiire) And
-                           strVal <> CStr(genmSirskTkaSyurui.Hjtksl) Then
-                            PO_ErrMsg = "単価種類 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSirskTkaSyurui.HjSirSiire) & "," & CStr(genmSirskTkaSyurui.Hjtksl) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmSirskTkaSyurui.HyojunSir) And
+                           strVal <> CStr(genmSirskTkaSyurui.HyojunUri) Then
+                            PO_ErrMsg = "単価種類 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSirskTkaSyurui.HyojunSir) & "," & CStr(genmSirskTkaSyurui.HyojunUri) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
                         PO_Struct.TKA_SYURUI = CType(strVal, genmSirskTkaSyurui)
@@ -1323,20 +1323,20 @@ Module MDL_F01_Sirsk
                         PO_Struct.TKA_KAKE_RATE = CInt(strVal)
 
                     Case MyId.TAX_PROC_FL        '税処理区分
-                        If strVal <> CStr(genmTaxProcFl.eTaxProcShiire) And
-                           strVal <> CStr(genmTaxProcFl.eTaxProcSotogawa) And
-                           strVal <> CStr(genmTaxProcFl.eTaxProcUchigawa) And
-                           strVal <> CStr(genmTaxProcFl.eTaxProcNull) Then
-                            PO_ErrMsg = "税処理区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmTaxProcFl.eTaxProcShiire) & "," & CStr(genmTaxProcFl.eTaxProcSotogawa) & "," & CStr(genmTaxProcFl.eTaxProcUchigawa) & "," & CStr(genmTaxProcFl.eTaxProcNull) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmTaxProcFl.SeiqSoto) And
+                           strVal <> CStr(genmTaxProcFl.DenSoto) And
+                           strVal <> CStr(genmTaxProcFl.DenUti) And
+                           strVal <> CStr(genmTaxProcFl.Nasi) Then
+                            PO_ErrMsg = "税処理区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmTaxProcFl.SeiqSoto) & "," & CStr(genmTaxProcFl.DenSoto) & "," & CStr(genmTaxProcFl.DenUti) & "," & CStr(genmTaxProcFl.Nasi) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
                         PO_Struct.TAX_PROC_FL = CType(strVal, genmTaxProcFl)
 
                     Case MyId.TAX_HSU_FL        '税端数区分
-                        If strVal <> CStr(genmTaxHsuFl.eTaxHsuSitagiri) And
-                           strVal <> CStr(genmTaxHsuFl.eTaxHsuKiriage) And
-                           strVal <> CStr(genmTaxHsuFl.eTaxHsuSiSyaGonyuu) Then
-                            PO_ErrMsg = "税端数区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmTaxHsuFl.eTaxHsuSitagiri) & "," & CStr(genmTaxHsuFl.eTaxHsuKiriage) & "," & CStr(genmTaxHsuFl.eTaxHsuSiSyaGonyuu) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmTaxHsuFl.Down) And
+                           strVal <> CStr(genmTaxHsuFl.Up) And
+                           strVal <> CStr(genmTaxHsuFl.UpDown) Then
+                            PO_ErrMsg = "税端数区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmTaxHsuFl.Down) & "," & CStr(genmTaxHsuFl.Up) & "," & CStr(genmTaxHsuFl.UpDown) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
                         PO_Struct.TAX_HSU_FL = CType(strVal, genmTaxHsuFl)
@@ -1406,12 +1406,12 @@ Module MDL_F01_Sirsk
                         PO_Struct.BIKOU3 = strVal
 
                     Case MyId.SIYO_KBN
-                        If strVal <> CStr(genmSiyoKbn.Not_Siyo) And
-                           strVal <> CStr(genmSiyoKbn.Siyo) And
-                           strVal <> CStr(genmSiyoKbn.Siire_Tm) Then
-                            PO_ErrMsg = "使用区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSiyoKbn.Not_Siyo) & "," &
-                                                                                         CStr(genmSiyoKbn.Siyo) & "," &
-                                                                                         CStr(genmSiyoKbn.Siire_Tm) & " 以外の値が指定されています"
+                        If strVal <> CStr(genmSiyoKbn.SiyoOff) And
+                           strVal <> CStr(genmSiyoKbn.SiyoOn) And
+                           strVal <> CStr(genmSiyoKbn.SiyoTeisi) Then
+                            PO_ErrMsg = "使用区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmSiyoKbn.SiyoOff) & "," &
+                                                                                         CStr(genmSiyoKbn.SiyoOn) & "," &
+                                                                                         CStr(genmSiyoKbn.SiyoTeisi) & " 以外の値が指定されています"
                             Exit Try
                         End If
 
@@ -1504,9 +1504,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_KOZA_NO = strVal
 
                     Case MyId.FB_KOZA_SYU    'FB口座種別
-                        If strVal <> CStr(genmKozaSyu.Tozasin) And
-                           strVal <> CStr(genmKozaSyu.Firi_Hujrh) Then
-                            PO_ErrMsg = "FB口座種別 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmKozaSyu.Tozasin) & "," & CStr(genmKozaSyu.Firi_Hujrh) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmKozaSyu.Toza) And
+                           strVal <> CStr(genmKozaSyu.Futu) Then
+                            PO_ErrMsg = "FB口座種別 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmKozaSyu.Toza) & "," & CStr(genmKozaSyu.Futu) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
 
@@ -1537,9 +1537,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_TAKO_FL = CType(strVal, genmFbTakoFl)
 
                     Case MyId.FB_TESURYO_FL    'FB手数料区分
-                        If strVal <> CStr(genmFbTesuryoFl.Jidou) And
+                        If strVal <> CStr(genmFbTesuryoFl.Jido) And
                            strVal <> CStr(genmFbTesuryoFl.Kotei) Then
-                            PO_ErrMsg = "FB手数料計算区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmFbTesuryoFl.Jidou) & "," & CStr(genmFbTesuryoFl.Kotei) & " 以外の値が指定されています" & "     値 = " & strVal
+                            PO_ErrMsg = "FB手数料計算区分 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmFbTesuryoFl.Jido) & "," & CStr(genmFbTesuryoFl.Kotei) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
 
@@ -1560,9 +1560,9 @@ Module MDL_F01_Sirsk
                         PO_Struct.FB_TESURYO = CInt(strVal)
 
                     Case MyId.FB_FURI_HOU_FL    'FB振込方法
-                        If strVal <> CStr(genmFbFuriHouFl.Telegram) And
-                           strVal <> CStr(genmFbFuriHouFl.Document) Then
-                            PO_ErrMsg = "FB振込方法 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmFbFuriHouFl.Telegram) & "," & CStr(genmFbFuriHouFl.Document) & " 以外の値が指定されています" & "     値 = " & strVal
+                        If strVal <> CStr(genmFbFuriHouFl.Densin) And
+                           strVal <> CStr(genmFbFuriHouFl.Bunsyo) Then
+                            PO_ErrMsg = "FB振込方法 (" & CStr(LoopID + 1) & "列目) に " & CStr(genmFbFuriHouFl.Densin) & "," & CStr(genmFbFuriHouFl.Bunsyo) & " 以外の値が指定されています" & "     値 = " & strVal
                             Exit Try
                         End If
 
@@ -1774,7 +1774,7 @@ Module MDL_F01_Sirsk
                     Case MyId.ADR3
                         ' Address 3 and 4, the domestic/overseas flag and the currency are listed
                         ' only when gunyGAIKOKU_RIYO is Tekiyou.
-                        If gunyGAIKOKU_RIYO = genmGaikokuRiyou.Tekiyou Then
+                        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                             LvItem.Text = "住所３"
                             LvItem.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
                         Else
@@ -1782,7 +1782,7 @@ Module MDL_F01_Sirsk
                         End If
 
                     Case MyId.ADR4
-                        If gunyGAIKOKU_RIYO = genmGaikokuRiyou.Tekiyou Then
+                        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                             LvItem.Text = "住所４"
                             LvItem.ToolTipText &= vbCrLf & CStr(100) & " ﾊﾞｲﾄまで"
                         Else
@@ -1812,7 +1812,7 @@ Module MDL_F01_Sirsk
                     Case MyId.SIME_TYPE
                         LvItem.Text = "締切形式"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmSimeType.Month) & ":月締め　" & CStr(genmSimeType.Week) & ":週締め　" & CStr(genmSimeType.Upai) & ":都度支払"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmSimeType.Tuki) & ":月締め　" & CStr(genmSimeType.Syu) & ":週締め　" & CStr(genmSimeType.Tudo) & ":都度支払"
 
                     Case MyId.KAISYU_CD_TUDO
                         LvItem.Text = "決済方法都度請求用"
@@ -1848,12 +1848,12 @@ Module MDL_F01_Sirsk
                     Case MyId.GENKAKE_FL
                         LvItem.Text = "現掛区分"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmGenKakeFl.eSirGenkin) & ":掛仕入　" & CStr(genmGenKakeFl.eSirKake) & ":現金仕入　" & CStr(genmGenKakeFl.eSirMaebarai) & ":前払仕入"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmGenKakeFl.Cash) & ":掛仕入　" & CStr(genmGenKakeFl.Kake) & ":現金仕入　" & CStr(genmGenKakeFl.Mae) & ":前払仕入"
 
                     Case MyId.TESUURYO_FL
                         LvItem.Text = "手数料負担区分"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmTesuuryoFL.Toho) & ":当方　" & CStr(genmTesuuryoFL.Sakata) & ":先方"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmTesuuryoFL.Touhou) & ":当方　" & CStr(genmTesuuryoFL.Senpou) & ":先方"
 
                     Case MyId.TEGATA_SITE
                         LvItem.Text = "手形サイト"
@@ -1863,7 +1863,7 @@ Module MDL_F01_Sirsk
                     Case MyId.SIRSK_SYUBETU
                         LvItem.Text = "仕入先種別"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmSirskSyubetu.SirSk) & ":通常仕入先　" & CStr(genmSirskSyubetu.Jisya) & ":自社"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmSirskSyubetu.Common) & ":通常仕入先　" & CStr(genmSirskSyubetu.Jisya) & ":自社"
 
                     Case MyId.SIRSK_KBN1, MyId.SIRSK_KBN2, MyId.SIRSK_KBN3,
                          MyId.SIRSK_KBN4, MyId.SIRSK_KBN5
@@ -1875,7 +1875,7 @@ Module MDL_F01_Sirsk
                     Case MyId.KNG_HSU_FL
                         LvItem.Text = "金額端数区分"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmKngHsuFl.eKngSitagiri) & ":切捨 " & CStr(genmKngHsuFl.eKngKiriage) & ":切上 " & CStr(genmKngHsuFl.eKngSiSyaGonyuu) & ":四捨五入"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmKngHsuFl.Down) & ":切捨 " & CStr(genmKngHsuFl.Up) & ":切上 " & CStr(genmKngHsuFl.UpDown) & ":四捨五入"
 
                     Case MyId.JIGYOU_CD
                         'グループ共通情報
@@ -1888,10 +1888,10 @@ Module MDL_F01_Sirsk
                         LvItem.ToolTipText &= vbCrLf & "担当者マスタに登録済みのコードを指定"
 
                     Case MyId.GAIKOKU_FL
-                        If gunyGAIKOKU_RIYO = genmGaikokuRiyou.Tekiyou Then
+                        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                             LvItem.Text = "国内/海外区分"
                             LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                            LvItem.ToolTipText &= vbCrLf & CStr(genmGaikokuFl.eNaiKoku) & ":国内、" & CStr(genmGaikokuFl.eKaiGai) & ":海外"
+                            LvItem.ToolTipText &= vbCrLf & CStr(genmGaikokuFl.Uti) & ":国内、" & CStr(genmGaikokuFl.Soto) & ":海外"
                         Else
                             Continue For
                         End If
@@ -1912,7 +1912,7 @@ Module MDL_F01_Sirsk
                     Case MyId.TKA_SYURUI
                         LvItem.Text = "単価種類"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmSirskTkaSyurui.HjSirSiire) & ":標準売上単価　" & CStr(genmSirskTkaSyurui.Hjtksl) & ":標準仕入単価"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmSirskTkaSyurui.HyojunSir) & ":標準売上単価　" & CStr(genmSirskTkaSyurui.HyojunUri) & ":標準仕入単価"
 
                     Case MyId.TKA_KAKE_RATE
                         LvItem.Text = "単価掛率"
@@ -1922,15 +1922,15 @@ Module MDL_F01_Sirsk
                     Case MyId.TAX_PROC_FL
                         LvItem.Text = "税処理区分"
                         LvItem.ToolTipText &= vbCrLf & "数値を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmTaxProcFl.eTaxProcShiire) & ":支払時外税　" & _
-                                                                CStr(genmTaxProcFl.eTaxProcSotogawa) & ":伝票毎外税　" & _
-                                                                CStr(genmTaxProcFl.eTaxProcUchigawa) & ":伝票毎内税　" & _
-                                                                CStr(genmTaxProcFl.eTaxProcNull) & ":税計算なし"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmTaxProcFl.SeiqSoto) & ":支払時外税　" & _
+                                                                CStr(genmTaxProcFl.DenSoto) & ":伝票毎外税　" & _
+                                                                CStr(genmTaxProcFl.DenUti) & ":伝票毎内税　" & _
+                                                                CStr(genmTaxProcFl.Nasi) & ":税計算なし"
 
                     Case MyId.TAX_HSU_FL
                         LvItem.Text = "税端数区分"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmTaxHsuFl.eTaxHsuSitagiri) & ":切捨 " & CStr(genmTaxHsuFl.eTaxHsuKiriage) & ":切上 " & CStr(genmTaxHsuFl.eTaxHsuSiSyaGonyuu) & ":四捨五入"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmTaxHsuFl.Down) & ":切捨 " & CStr(genmTaxHsuFl.Up) & ":切上 " & CStr(genmTaxHsuFl.UpDown) & ":四捨五入"
 
                     Case MyId.KOZA_CD
                         '口座ｺｰﾄﾞ
@@ -1943,7 +1943,7 @@ Module MDL_F01_Sirsk
                         LvItem.ToolTipText &= vbCrLf & "得意先マスタに登録済みのコードを指定"
 
                     Case MyId.TUKA_CD
-                        If gunyGAIKOKU_RIYO = genmGaikokuRiyou.Tekiyou Then
+                        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
                             LvItem.Text = "通貨コード"
                             LvItem.ToolTipText &= vbCrLf & "通貨マスタに登録済みのコードを指定"
                         Else
@@ -1965,7 +1965,7 @@ Module MDL_F01_Sirsk
                     Case MyId.SIYO_KBN
                         LvItem.Text = "使用区分"
                         LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                        LvItem.ToolTipText &= vbCrLf & CStr(genmSiyoKbn.Not_Siyo) & ":使用しない　" & CStr(genmSiyoKbn.Siyo) & ":使用する　" & CStr(genmSiyoKbn.Siire_Tm) & ":仕入停止"
+                        LvItem.ToolTipText &= vbCrLf & CStr(genmSiyoKbn.SiyoOff) & ":使用しない　" & CStr(genmSiyoKbn.SiyoOn) & ":使用する　" & CStr(genmSiyoKbn.SiyoTeisi) & ":仕入停止"
 
                     Case MyId.FB_FL
                         ' The FB columns are listed only when gunyMIHARAI_OPTION is Ari.
@@ -2042,7 +2042,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             LvItem.Text = "FB口座種別"
                             LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                            LvItem.ToolTipText &= vbCrLf & CStr(genmKozaSyu.Tozasin) & ":当座  " & CStr(genmKozaSyu.Firi_Hujrh) & ":普通"
+                            LvItem.ToolTipText &= vbCrLf & CStr(genmKozaSyu.Toza) & ":当座  " & CStr(genmKozaSyu.Futu) & ":普通"
                         Else
                             Continue For
                         End If
@@ -2070,7 +2070,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             LvItem.Text = "FB手数料計算区分"
                             LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                            LvItem.ToolTipText &= vbCrLf & CStr(genmFbTesuryoFl.Jidou) & ":自動、" & CStr(genmFbTesuryoFl.Kotei) & ":固定"
+                            LvItem.ToolTipText &= vbCrLf & CStr(genmFbTesuryoFl.Jido) & ":自動、" & CStr(genmFbTesuryoFl.Kotei) & ":固定"
                             LvItem.ToolTipText &= vbCrLf & "手数料負担が「1:先方」の場合のみ設定できます。"
                             LvItem.ToolTipText &= vbCrLf & "「0:当方」の場合にFB手数料計算区分を設定しても無効です（自動になります）"
                         Else
@@ -2092,7 +2092,7 @@ Module MDL_F01_Sirsk
                         If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
                             LvItem.Text = "FB振込方法"
                             LvItem.ToolTipText &= vbCrLf & "数字を指定"
-                            LvItem.ToolTipText &= vbCrLf & CStr(genmFbFuriHouFl.Telegram) & ":電信、" & CStr(genmFbFuriHouFl.Document) & ":文書"
+                            LvItem.ToolTipText &= vbCrLf & CStr(genmFbFuriHouFl.Densin) & ":電信、" & CStr(genmFbFuriHouFl.Bunsyo) & ":文書"
                         Else
                             Continue For
                         End If

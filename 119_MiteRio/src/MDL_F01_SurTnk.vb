@@ -1,6 +1,7 @@
 Imports System.Globalization
 
 Module MDL_F01_SurTnk
+    Private Const CI_NORMAL As Integer = 0     '正常終了
     Private m_clsSurTnk As CLS_M56_SurTnk
     Private m_clsKazei As CLS_M01_Kazei = Nothing
     Private m_clsToksk As CLS_M32_Toksk

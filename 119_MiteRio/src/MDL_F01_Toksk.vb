@@ -6,6 +6,7 @@ Imports FarPoint.Win.Spread
 ''' Each line then passes CheckDataLine, FncErrCheck and Kousin inside one transaction.
 ''' </summary>
 Module MDL_F01_Toksk
+    Private Const gcNORMAL As Integer = 0      '正常終了
 
     '2021/11/09 Ⅰコース対応 add ----------------------------------------- START
     Private m_existMyRec As Boolean '得意先レコード存在フラグ
@@ -18,7 +19,7 @@ Module MDL_F01_Toksk
     'マスタテーブルアクセスクラス
     '------------------------------------------------------------------
     Private m_clsToksk As CLS_M32_Toksk = Nothing
-    Private m_clsJigyou As CLS_M20_Jigyou = Nothing
+    Private m_clsJigyou As OfficeRepository = Nothing
     Private m_clsKaisyu As CLS_M23_Kaisyu = Nothing
     Private m_clsKoza As CLS_M24_Koza = Nothing
     Private m_clsTiku As CLS_M27_Tiku = Nothing
@@ -30,7 +31,7 @@ Module MDL_F01_Toksk
     '---------------------------------------------------
     '各マスタのデータ取得List
     '---------------------------------------------------
-    Private m_lstJigyou As New List(Of CLS_M20_Jigyou.gtypJigyou)
+    Private m_lstJigyou As New List(Of OfficeRepository.OfficeRecord)
     Private m_lstKaisyu As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
     Private m_lstKoza As New List(Of CLS_M24_Koza.gtypKoza)
     Private m_lstTiku As New List(Of MstDef.gtypBnr)
@@ -400,7 +401,7 @@ PROC_EXIT:
                         End If
 
                     Case MyId.JIGYOU_CD
-                        m_clsJigyou = New CLS_M20_Jigyou(gcnnMain)
+                        m_clsJigyou = New OfficeRepository(gcnnMain)
                         intRtn = m_clsJigyou.GetJigyou(m_lstJigyou, PO_ErrMsg)
                         If intRtn < gcNORMAL Then
                             GoTo PROC_EXIT
@@ -1434,7 +1435,7 @@ PROC_EXIT:
                         If strVal <> "" Then
                             Dim flgFind As Boolean = False
                             For sub1 As Integer = 0 To m_lstJigyou.Count - 1
-                                If m_lstJigyou(sub1).CD.Trim = strVal Then
+                                If m_lstJigyou(sub1).Code.Trim = strVal Then
                                     flgFind = True
                                     Exit For
                                 End If
@@ -1463,7 +1464,7 @@ PROC_EXIT:
                         Dim flgFind As Boolean = False
 
                         For sub1 As Integer = 0 To m_lstTanto.Count - 1
-                            If m_lstTanto(sub1).CD.Trim = strVal Then
+                            If m_lstTanto(sub1).Code.Trim = strVal Then
                                 flgFind = True
                                 Exit For
                             End If

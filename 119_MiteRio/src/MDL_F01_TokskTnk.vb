@@ -5,6 +5,7 @@ Imports MiteRio.FK01
 Imports MiteRio.MDL_F01_Main
 
 Module MDL_F01_TokskTnk
+    Private Const DICOM_DBLQUOTE As String = """"     'ダブルクォーテーション
     Private Enum MyId
         TOKSK_CD = 0
         HIN_CD = 1

@@ -5,6 +5,7 @@ Imports System.Text
 Imports MiteRio.FK01
 
 Module MDL_F01_TukaTnk
+    Private Const STS_OK As Integer = 0        '正常終了
 
     Private m_clsTukaTnk As CLS_M67_TukaTnk = Nothing
     Private m_existMyRec As Boolean

@@ -5,7 +5,7 @@ Partial Class ProductionSearchForm
     Friend WithEvents btnSelect As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents pnlTitle As System.Windows.Forms.Panel
-    Friend WithEvents mainPanel As System.Windows.Forms.Panel
+    Friend WithEvents pnl1 As System.Windows.Forms.Panel
     Friend WithEvents Ani_ProgressRev1 As MiteRio.Ani_ProgressRev
     Friend WithEvents grpJoken1 As System.Windows.Forms.GroupBox
     Friend WithEvents pnlJoken1 As System.Windows.Forms.Panel

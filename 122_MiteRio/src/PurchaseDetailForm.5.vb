@@ -337,7 +337,7 @@ PROC_EXIT:
             'Excelデータ作成 ( 旧方式、新方式 )
             '--------------------------------
             intRtn = Export_ExcelDirect(ds, _
-                                        ExportDefinitions.gstrFK12_ExportFileNm, _
+                                        FK12.gstrFK12_ExportFileNm, _
                                         strErrMsg)
 
             If intRtn < 0 Then Exit Sub

@@ -356,9 +356,9 @@ Partial Module CellDefinitions
             Dim strColSelect As String = ""
 
             '取得項目をselect項目に変換
-            For i As Integer = 0 To UBound(ExportSettings.gusrFK12_ColSelect)
+            For i As Integer = 0 To UBound(FK12.gusrFK12_ColSelect)
                 If strColSelect <> "" Then strColSelect = strColSelect & ", "
-                strColSelect = strColSelect & ExportSettings.gusrFK12_ColSelect(i).SqlColNm
+                strColSelect = strColSelect & FK12.gusrFK12_ColSelect(i).SqlColNm
             Next
 
             If strColSelect.IndexOf("MIKESI_KIN") >= 0 Then
@@ -407,12 +407,12 @@ Partial Module CellDefinitions
             'ORDER BY部
             strSQL.AppendLine("ORDER BY ")
             For i As Integer = 0 To 2
-                If ExportSettings.gintFK12_SortCol(i) <> "" Then
-                    strSQL.AppendLine(ExportSettings.gintFK12_SortCol(i) & " " & ExportSettings.gstrFK12_SortType(i) & ", ")
+                If FK12.gintFK12_SortCol(i) <> "" Then
+                    strSQL.AppendLine(FK12.gintFK12_SortCol(i) & " " & FK12.gstrFK12_SortType(i) & ", ")
                 End If
             Next
             strSQL.AppendLine(" B.DATA_NO ASC ")
-            If Trim(ExportSettings.gintFK12_SortCol(0)) <> "B.LINE_NO" And Trim(ExportSettings.gintFK12_SortCol(1)) <> "B.LINE_NO" And Trim(ExportSettings.gintFK12_SortCol(2)) <> "B.LINE_NO" Then
+            If Trim(FK12.gintFK12_SortCol(0)) <> "B.LINE_NO" And Trim(FK12.gintFK12_SortCol(1)) <> "B.LINE_NO" And Trim(FK12.gintFK12_SortCol(2)) <> "B.LINE_NO" Then
                 strSQL.AppendLine(" , B.LINE_NO ASC")
             End If
 

@@ -1,4 +1,4 @@
-Partial Public Module ExportSettings
+Partial Public Module FK12
 
     Private Const C_MODULE_NAME As String = "FK12"
 

@@ -1,4 +1,4 @@
-Partial Public Module ExportSettings
+Partial Public Module FK12
 
     ''' <summary>
     ''' 運用定義マスタより条件群を取得

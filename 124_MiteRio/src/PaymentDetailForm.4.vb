@@ -663,7 +663,7 @@ THIS_PROC_EXIT:
             End If
 
             'Excel出力
-            nRetc = Export_ExcelDirect(ds, PaymentExportSettings.gstrFK12_ExportFileNm, strErrMsg)
+            nRetc = Export_ExcelDirect(ds, FK12.gstrFK12_ExportFileNm, strErrMsg)
 
         Catch ex As Exception
             Dim fr As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

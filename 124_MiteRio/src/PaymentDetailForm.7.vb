@@ -1,6 +1,6 @@
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
-Imports PaymentExportSettings
+Imports MiteRio.FK12
 
 Partial Public Class PaymentDetailForm
     Inherits FRM_COM01_001

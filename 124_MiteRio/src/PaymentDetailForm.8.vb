@@ -16,122 +16,122 @@ Partial Public Class PaymentDetailForm
     ''' </summary>
     Private Sub SubSetExportCol_Pivt()
 
-        Dim SpdExpCol As PaymentExportSettings.gtypExpCol
+        Dim SpdExpCol As FK12.gtypExpCol
 
         ' Replaces any previous list instead of clearing it, so a reference held to the old list
         ' keeps its old contents.
-        gusrFK12_ColPivt = New List(Of PaymentExportSettings.gtypExpCol)
+        gusrFK12_ColPivt = New List(Of FK12.gtypExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "支払データNo"
         '' FBデータ時追加 2016.03.24
         SpdExpCol.SqlColNm = "H.DATA_NO "
         SpdExpCol.SaveColNm = "DATA_NO"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "伝票No"
         SpdExpCol.SqlColNm = "H.DEN_NO "
         SpdExpCol.SaveColNm = "DEN_NO"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "仕入先コード・仕入先略名"
         SpdExpCol.SqlColNm = "(H.SIRSK_CD + ' ' + SK.SIRSK_RM) AS SIRSK_CD_RM "
         SpdExpCol.SaveColNm = "TOKSK_CD_RM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "支払伝区種類"
         SpdExpCol.SqlColNm = "(CASE H.SHADEN_SYU_FL WHEN 1 THEN '前払' WHEN 2 THEN '振替' ELSE '通常' END) AS SHADEN_SYU_FL "
         SpdExpCol.SaveColNm = "SHADEN_SYU_FL"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "決算年月日"
         SpdExpCol.SqlColNm = "H.SETL_YMD "
         SpdExpCol.SaveColNm = "SETL_YMD"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xl99ToDD
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xl99ToDD
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "月次締切日"
         SpdExpCol.SqlColNm = "H.MON_SIMYMD "
         SpdExpCol.SaveColNm = "MON_SIMYMD"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlYmd
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlYmd
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "支払年月"
         SpdExpCol.SqlColNm = "CONVERT(CHAR(6), H.DEN_YMD) AS DEN_YM "
         SpdExpCol.SaveColNm = "DEN_YM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlYm
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlYm
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "支払日"
         SpdExpCol.SqlColNm = "H.DEN_YMD "
         SpdExpCol.SaveColNm = "DEN_YMD"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlYmd
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlYmd
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "営業担当コード・担当略名"
         ' IsNull on the joined name means a missing master row gives the code plus a trailing
         ' space rather than NULL for the whole expression.
         SpdExpCol.SqlColNm = "(H.TAN_CD + ' ' + IsNull(TN.TAN_RM, '')) AS TAN_CD_RM "
         SpdExpCol.SaveColNm = "TAN_CD_RM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "部課コード・部課略名"
         SpdExpCol.SqlColNm = "(H.BUKA_CD + ' ' + IsNull(BK.BUKA_RM, '')) AS BUKA_CD_RM "
         SpdExpCol.SaveColNm = "BUKA_CD_RM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "事業所コード・事業所略名"
         SpdExpCol.SqlColNm = "(H.JIGYOU_CD + ' ' + IsNull(JG.JIGYOU_RM, '')) AS JIGYOU_CD_RM "
         SpdExpCol.SaveColNm = "JIGYOU_CD_RM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "支払年月"
         SpdExpCol.SqlColNm = "CONVERT(CHAR(6), H.SIME_YMD) AS SIME_YM "
         SpdExpCol.SaveColNm = "SIME_YM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlYm
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlYm
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "支払締日"
         SpdExpCol.SqlColNm = "H.SIME_YMD "
         SpdExpCol.SaveColNm = "SIME_YMD"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xl99ToDD
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xl99ToDD
         gusrFK12_ColPivt.Add(SpdExpCol)
 
         '' FBデータ時追加 2016.03.24
         If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
 
             ' Currency and rate are offered only when the foreign-currency setting is enabled.
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "通貨"
             SpdExpCol.SqlColNm = "H.TUKA_CD "
             SpdExpCol.SaveColNm = "TUKA_CD"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
 
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "レート"
             SpdExpCol.SqlColNm = "H.RATE "
             SpdExpCol.SaveColNm = "RATE"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             ' SyosuKeta 4 makes the export format "#,##0.0000", so a rate of 1234.5 shows as
             ' 1,234.5000.
             SpdExpCol.FormatStr = "#,##0.0000"
@@ -140,166 +140,166 @@ Partial Public Class PaymentDetailForm
 
         End If
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "摘要コード・摘要１・摘要２"
         SpdExpCol.SqlColNm = "(H.TEKI_CD + ' ' + H.TEKI_NM1 + H.TEKI_NM2) AS TEKI_CD_1_2 "
         SpdExpCol.SaveColNm = "TEKI_CD_1_2"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
         ' Offered only when the unpaid option is enabled. A flag of 1 shows as a filled square and
         ' anything else as an empty string.
         If gunyMIHARAI_OPTION = FKDef.genmMiharaiOption.Ari Then
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "FB作成区分"
             SpdExpCol.SqlColNm = "(CASE H.FB_FL WHEN 1 THEN '■' ELSE '' END) AS FB_FL_NM"
             SpdExpCol.SaveColNm = "FB_FL_NM"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
         End If
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "伝区・伝区略称"
         SpdExpCol.SqlColNm = "(B.DENKU_CD + ' ' + DN.DENKU_RM) AS DENKU_CD_NM "
         SpdExpCol.SaveColNm = "DENKU_CD_NM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "口座コード・口座名"
         SpdExpCol.SqlColNm = "(B.KOZA_CD + ' ' + IsNull(KZ.KOZA_NM, '')) AS KOZA_CD_RM "
         SpdExpCol.SaveColNm = "SOUKO_CD_RM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "手形No"
         SpdExpCol.SqlColNm = "B.TEG_NO "
         SpdExpCol.SaveColNm = "TEG_NO"
         ' There is no FormatStr here, so Export_ExcelDirect writes this value through its string
         ' branch, not as a number, even though its column gets a numeric format.
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "手形年月"
         SpdExpCol.SqlColNm = "CONVERT(CHAR(6), B.TEG_YMD) AS TEG_YM "
         SpdExpCol.SaveColNm = "TEG_YM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlYm
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlYm
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "手形振出日"
         SpdExpCol.SqlColNm = "B.FUR_YMD "
         SpdExpCol.SaveColNm = "FUR_YMD"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlYmd
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlYmd
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "手形期日"
         SpdExpCol.SqlColNm = "B.TEG_YMD "
         SpdExpCol.SaveColNm = "TEG_YMD"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlYmd
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlYmd
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "支払額"
         ' The amount columns set FormatStr, so the export writes their raw values and writes 0
         ' where the value is NULL.
         SpdExpCol.SqlColNm = " B.KIN "
         SpdExpCol.SaveColNm = "KIN"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "税抜金額"
         SpdExpCol.SqlColNm = " B.ZEIOFF "
         SpdExpCol.SaveColNm = "ZEIOFF"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "消費税"
         SpdExpCol.SqlColNm = " B.ZEI "
         SpdExpCol.SaveColNm = "ZEI"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "買掛支払額"
         SpdExpCol.SqlColNm = " B.KAIK_KIN "
         SpdExpCol.SaveColNm = "KAIK_KIN"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "買掛_税抜金額"
         SpdExpCol.SqlColNm = " B.KAIK_ZEIOFF "
         SpdExpCol.SaveColNm = "KAIK_ZEIOFF"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "買掛_明細消費税"
         SpdExpCol.SqlColNm = " B.KAIK_ZEI "
         SpdExpCol.SaveColNm = "KAIK_ZEI"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "内未払額"
         SpdExpCol.SqlColNm = " B.MIHA_KIN "
         SpdExpCol.SaveColNm = "MIHA_KIN"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "未払_税抜金額"
         SpdExpCol.SqlColNm = " B.MIHA_ZEIOFF "
         SpdExpCol.SaveColNm = "MIHA_ZEIOFF"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "未払_明細消費税"
         SpdExpCol.SqlColNm = " B.MIHA_ZEI "
         SpdExpCol.SaveColNm = "MIHA_ZEI"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         SpdExpCol.FormatStr = "#,##0"
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "備考"
         SpdExpCol.SqlColNm = "B.BIKOU "
         SpdExpCol.SaveColNm = "BIKOU"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "相殺得意先コード・相殺得意先略名"
         SpdExpCol.SqlColNm = "(B.TOKSK_CD + ' ' + IsNull(TK.TOKSK_RM, '')) AS TOKSK_CD_RM "
         SpdExpCol.SaveColNm = "TOKSK_CD_RM"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "マーク"
         SpdExpCol.SqlColNm = "B.CHECK_MK "
         SpdExpCol.SaveColNm = "CHECK_MK"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
-        SpdExpCol = New PaymentExportSettings.gtypExpCol
+        SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "入力担当者コード"
         SpdExpCol.SqlColNm = "B.INPMAN "
         SpdExpCol.SaveColNm = "INPMAN"
-        SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+        SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
         ' Makes five entries whose aliases are SKB1 to SKB5, so the query must join those aliases.
@@ -307,11 +307,11 @@ Partial Public Class PaymentDetailForm
         ' SIRSK_BNR_CD_NM2 ".
         For i As Integer = 1 To 5
 
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "仕入先分類コード" & i & "・仕入先分類略名" & i
             SpdExpCol.SqlColNm = "(SK.SIRSK_BNR_CD" & i & " + ' '  + IsNull(SKB" & i & ".SIRSK_BNR_NM, '')) AS SIRSK_BNR_CD_NM" & i & " "
             SpdExpCol.SaveColNm = "SIRSK_BNR_CD_RM" & i
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
 
         Next
@@ -319,45 +319,45 @@ Partial Public Class PaymentDetailForm
         ' A supplier class is offered only when its caption setting is non-empty, and that caption
         ' becomes part of the column title.
         If gstrSIRSK_KBN1 <> "" Then
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "仕入先区分." & gstrSIRSK_KBN1
             SpdExpCol.SqlColNm = "SK.SIRSK_KBN1 "
             SpdExpCol.SaveColNm = "SIRSK_KBN1"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
         End If
 
         If gstrSIRSK_KBN2 <> "" Then
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "仕入先区分." & gstrSIRSK_KBN2
             SpdExpCol.SqlColNm = "SK.SIRSK_KBN2 "
             SpdExpCol.SaveColNm = "SIRSK_KBN2"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
         End If
 
         If gstrSIRSK_KBN3 <> "" Then
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "仕入先区分." & gstrSIRSK_KBN3
             SpdExpCol.SqlColNm = "SK.SIRSK_KBN3 "
             SpdExpCol.SaveColNm = "SIRSK_KBN3"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
         End If
         If gstrSIRSK_KBN4 <> "" Then
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "仕入先区分." & gstrSIRSK_KBN4
             SpdExpCol.SqlColNm = "SK.SIRSK_KBN4 "
             SpdExpCol.SaveColNm = "SIRSK_KBN4"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
         End If
         If gstrSIRSK_KBN5 <> "" Then
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "仕入先区分." & gstrSIRSK_KBN5
             SpdExpCol.SqlColNm = "SK.SIRSK_KBN5 "
             SpdExpCol.SaveColNm = "SIRSK_KBN5"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
         End If
 
@@ -365,11 +365,11 @@ Partial Public Class PaymentDetailForm
         ' shows as domestic.
         If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
 
-            SpdExpCol = New PaymentExportSettings.gtypExpCol
+            SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "国内・海外"
             SpdExpCol.SqlColNm = "(CASE TK.GAIKOKU_FL WHEN 1 THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
             SpdExpCol.SaveColNm = "GAIKOKU_FL_NM"
-            SpdExpCol.XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlText
+            SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)
 
         End If
@@ -421,7 +421,7 @@ Partial Public Class PaymentDetailForm
                 s.Cells(y, intFldCnt + 1).Value = gusrFK12_ColSelect(intFldCnt).JpnColNm
 
                 Select Case gusrFK12_ColSelect(intFldCnt).XlsDataType
-                    Case PaymentExportSettings.enmExpExcelFormat.xlGeneral
+                    Case FK12.enmExpExcelFormat.xlGeneral
                         ''書式("#,##0.000") 2016.03.24
                         If gusrFK12_ColSelect(intFldCnt).SyosuKeta = 0 Then
                             s.Column(intFldCnt + 1).Style.Numberformat.Format = "#,##0"
@@ -452,7 +452,7 @@ Partial Public Class PaymentDetailForm
 
                     ' The numeric path is taken only when FormatStr is set. An xlGeneral column
                     ' without it is written as a string.
-                    If gusrFK12_ColSelect(intFldCnt).XlsDataType = PaymentExportSettings.enmExpExcelFormat.xlGeneral And gusrFK12_ColSelect(intFldCnt).FormatStr <> "" Then
+                    If gusrFK12_ColSelect(intFldCnt).XlsDataType = FK12.enmExpExcelFormat.xlGeneral And gusrFK12_ColSelect(intFldCnt).FormatStr <> "" Then
                         If Not r.IsNull(lngColumnNo) Then
                             s.Cells(y, intFldCnt + 1).Value = r.Item(lngColumnNo)
                         Else
@@ -467,11 +467,11 @@ Partial Public Class PaymentDetailForm
                             ' spaces so that each value stays on one line in its cell.
                             Dim wStr As String = Replace(CType(r.Item(lngColumnNo), String), vbNewLine, " ")
                             Select Case gusrFK12_ColSelect(intFldCnt).XlsDataType
-                                Case PaymentExportSettings.enmExpExcelFormat.xlYmd, PaymentExportSettings.enmExpExcelFormat.xlYm
+                                Case FK12.enmExpExcelFormat.xlYmd, FK12.enmExpExcelFormat.xlYm
                                     s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(wStr)
 
                                     ''99対応
-                                Case PaymentExportSettings.enmExpExcelFormat.xl99ToDD
+                                Case FK12.enmExpExcelFormat.xl99ToDD
                                     ' The value goes through Com06_99toDD before the usual date
                                     ' formatting.
                                     s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(wStr))

@@ -720,7 +720,7 @@ Public Module PaymentSlipSearch
             TEKI_NM1 = ""
             TEKI_NM2 = ""
 
-            LOG_FL = genmLogKbn.InTheCase
+            LOG_FL = genmLogKbn.Cur
             SIRSK_RM = ""
             TAN_RM = ""
 

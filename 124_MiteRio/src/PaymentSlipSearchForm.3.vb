@@ -592,7 +592,7 @@ Partial Public Class PaymentSlipSearchForm
 
     Try
       '-----------------------------------------------------------<< 選択情報の前処理 >>-+
-      m_SansyoInfo.SelLst.Clear()
+      PaymentSlipSearch.m_SansyoInfo.SelectedList.Clear()
 
       '-----------------------------------------------------------<< 選択情報の生成 >>-+
       If m_InitialCond.CanMultiSelect Then
@@ -614,7 +614,7 @@ Partial Public Class PaymentSlipSearchForm
               ' once per range.
               For jj As Integer = .Row To .Row + .RowCount - 1
                 PaymentSlipSearch.SetToStruct(_dataSet.Tables(0).Rows(jj), typWork)
-                m_SansyoInfo.SelLst.Add(typWork)
+                PaymentSlipSearch.m_SansyoInfo.SelectedList.Add(typWork)
               Next
             End With
           Next
@@ -629,15 +629,15 @@ Partial Public Class PaymentSlipSearchForm
             Exit Try
           End If
           PaymentSlipSearch.SetToStruct(_dataSet.Tables(0).Rows(.ActiveRowIndex), typWork)
-          m_SansyoInfo.SelLst.Add(typWork)
+          PaymentSlipSearch.m_SansyoInfo.SelectedList.Add(typWork)
         End With
 
       End If
 
       ' The form closes only when at least one slip was collected. Otherwise it stays open and
       ' IsSelected is left unchanged.
-      If m_SansyoInfo.SelLst.Count > 0 Then
-        m_SansyoInfo.IsSelected = True
+      If PaymentSlipSearch.m_SansyoInfo.SelectedList.Count > 0 Then
+        PaymentSlipSearch.m_SansyoInfo.IsSelected = True
         Me.Close()
       End If
 

@@ -14,11 +14,11 @@ Partial Public Class InOutDetailForm
     ' 【機能】EXCELエクスポート項目設定（ピボット用）
     '==================================================================
     Private Sub SubSetExportCol_Pivt()
-        Dim typCol As ExportColumnDefs.gtypExpCol
+        Dim typCol As FK12.gtypExpCol
 
         ' A new list is created on every call, so calling this again rebuilds the definitions
         ' instead of appending duplicates.
-        ExportColumnDefs.gusrFK12_ColPivt = New List(Of ExportColumnDefs.gtypExpCol)
+        FK12.gusrFK12_ColPivt = New List(Of FK12.gtypExpCol)
 
         ' Resetting to Nothing clears the fields left over from the previous entry, so a text
         ' column never carries an earlier FormatStr or SyosuKeta.
@@ -27,81 +27,81 @@ Partial Public Class InOutDetailForm
             .JpnColNm = "入出庫データNo"
             .SqlColNm = "H.DATA_NO "
             .SaveColNm = "DATA_NO"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "伝票No"
             .SqlColNm = "H.DEN_NO "
             .SaveColNm = "DEN_NO"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "決算年月日"
             .SqlColNm = "H.SETL_YMD "
             .SaveColNm = "SETL_YMD"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xl99ToDD
+            .XlsDataType = FK12.enmExpExcelFormat.xl99ToDD
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "月次締切日"
             .SqlColNm = "H.MON_SIMYMD "
             .SaveColNm = "MON_SIMYMD"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlYmd
+            .XlsDataType = FK12.enmExpExcelFormat.xlYmd
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "出庫年月"
             .SqlColNm = "CONVERT(CHAR(6), H.OUT_YMD) AS OUT_YM "
             .SaveColNm = "OUT_YM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlYm
+            .XlsDataType = FK12.enmExpExcelFormat.xlYm
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "入庫年月"
             .SqlColNm = "CONVERT(CHAR(6), H.IN_YMD) AS IN_YM "
             .SaveColNm = "IN_YM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlYm
+            .XlsDataType = FK12.enmExpExcelFormat.xlYm
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "伝票日付"
             .SqlColNm = "H.DEN_YMD "
             .SaveColNm = "DEN_YMD"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlYmd
+            .XlsDataType = FK12.enmExpExcelFormat.xlYmd
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "出庫日"
             .SqlColNm = "H.OUT_YMD "
             .SaveColNm = "OUT_YMD"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlYmd
+            .XlsDataType = FK12.enmExpExcelFormat.xlYmd
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "入庫日"
             .SqlColNm = "H.IN_YMD "
             .SaveColNm = "IN_YMD"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlYmd
+            .XlsDataType = FK12.enmExpExcelFormat.xlYmd
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
@@ -115,9 +115,9 @@ Partial Public Class InOutDetailForm
                         "WHEN '714' THEN '在庫振替' " & _
                         "ELSE '' END AS SYORI_KBN_NM "
             .SaveColNm = "SYORI_KBN_NM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
@@ -130,9 +130,9 @@ Partial Public Class InOutDetailForm
                                     "ELSE H.SYUSOUKO_CD + ' ' + ISNULL(SO_SYU.SOUKO_RM,'') END " & _
                         "AS SYUSOUKO_CD_RM"
             .SaveColNm = "SYUSOUKO_CD_RM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
@@ -144,90 +144,90 @@ Partial Public Class InOutDetailForm
                                     "ELSE H.NYUSOUKO_CD + ' ' + ISNULL(SO_NYU.SOUKO_RM,'') END " & _
                         "AS NYUSOUKO_CD_RM"
             .SaveColNm = "NYUSOUKO_CD_RM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "移動中倉庫コード・移動中倉庫略名"
             .SqlColNm = "(H.IDOSOUKO_CD + ' ' + SO_IDO.SOUKO_RM) AS IDOSOUKO_CD_RM "
             .SaveColNm = "IDOSOUKO_CD_RM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "営業担当コード・担当略名"
             .SqlColNm = "(H.TAN_CD + ' ' + IsNull(TN.TAN_RM, '')) AS TAN_CD_RM "
             .SaveColNm = "TAN_CD_RM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "部課コード・部課略名"
             .SqlColNm = "(H.BUKA_CD + ' ' + IsNull(BK.BUKA_RM, '')) AS BUKA_CD_RM "
             .SaveColNm = "BUKA_CD_RM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "事業所コード・事業所略名"
             .SqlColNm = "(H.JIGYOU_CD + ' ' + IsNull(JG.JIGYOU_RM, '')) AS JIGYOU_CD_RM "
             .SaveColNm = "JIGYOU_CD_RM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "摘要コード・摘要１・摘要２"
             .SqlColNm = "(H.TEKI_CD + ' ' + H.TEKI_NM1 + H.TEKI_NM2) AS TEKI_CD_1_2 "
             .SaveColNm = "TEKI_CD_1_2"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "伝区・伝区略称"
             .SqlColNm = "(B.DENKU_CD + ' ' + DN.DENKU_RM) AS DENKU_CD_NM "
             .SaveColNm = "DENKU_CD_NM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "商品コード・商品略名"
             .SqlColNm = "(B.HIN_CD + ' '  + HN.HIN_RM) AS HIN_CD_RM "
             .SaveColNm = "HIN_CD_RM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = FK01.gstrKIKAKU_TITLE
             .SqlColNm = "B.KIKAKU "
             .SaveColNm = "KIKAKU"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "LotNo"
             .SqlColNm = "B.LOT_NO "
             .SaveColNm = "LOT_NO"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
@@ -236,9 +236,9 @@ Partial Public Class InOutDetailForm
             ' than as a number.
             .SqlColNm = "(CASE B.LOT_RENBAN WHEN 0 THEN '' ELSE CONVERT(VARCHAR(12), B.LOT_RENBAN) END) AS LOT_RENBAN "
             .SaveColNm = "LOT_RENBAN"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         '商品分類ｺｰﾄﾞ１
         typCol = Nothing
@@ -248,63 +248,63 @@ Partial Public Class InOutDetailForm
             .JpnColNm = FK01.gstrHIN_BNR1 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR1 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD1 + ' ' + IsNull(HNB1.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM1 "
             .SaveColNm = "HIN_BNR_CD_NM1"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         '商品分類ｺｰﾄﾞ2
         typCol = Nothing
         With typCol
             .JpnColNm = FK01.gstrHIN_BNR2 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR2 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD2 + ' ' + IsNull(HNB2.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM2 "
             .SaveColNm = "HIN_BNR_CD_NM2"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         '商品分類ｺｰﾄﾞ3
         typCol = Nothing
         With typCol
             .JpnColNm = FK01.gstrHIN_BNR3 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR3 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD3 + ' ' + IsNull(HNB3.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM3 "
             .SaveColNm = "HIN_BNR_CD_NM3"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         '商品分類ｺｰﾄﾞ4
         typCol = Nothing
         With typCol
             .JpnColNm = FK01.gstrHIN_BNR4 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR4 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD4 + ' ' + IsNull(HNB4.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM4 "
             .SaveColNm = "HIN_BNR_CD_NM4"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         '商品分類ｺｰﾄﾞ5
         typCol = Nothing
         With typCol
             .JpnColNm = FK01.gstrHIN_BNR5 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR5 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD5 + ' ' + IsNull(HNB5.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM5 "
             .SaveColNm = "HIN_BNR_CD_NM5"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         '商品分類ｺｰﾄﾞ6
         typCol = Nothing
         With typCol
             .JpnColNm = FK01.gstrHIN_BNR6 & "ｺｰﾄﾞ・" & FK01.gstrHIN_BNR6 & "名"
             .SqlColNm = "(HN.HIN_BNR_CD6 + ' ' + IsNull(HNB6.HIN_BNR_NM, '')) AS HIN_BNR_CD_NM6 "
             .SaveColNm = "HIN_BNR_CD_NM6"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "賞味期限"
             .SqlColNm = "B.SELL_BY_YMD "
             .SaveColNm = "SELL_BY_YMD"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlYmd
+            .XlsDataType = FK12.enmExpExcelFormat.xlYmd
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         '原単価区分
         typCol = Nothing
@@ -316,9 +316,9 @@ Partial Public Class InOutDetailForm
                         "ELSE B.G_TANKA_FL " & _
                         "END G_TANKA_FL"
             .SaveColNm = "G_TANKA_FL"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         ' These two columns exist only when the setting is Ari. Every later column therefore
         ' shifts by two positions depending on configuration.
@@ -329,22 +329,22 @@ Partial Public Class InOutDetailForm
                 .JpnColNm = "入数"
                 .SqlColNm = "B.IRI_SUR "
                 .SaveColNm = "IRI_SUR"
-                .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+                .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
                 .FormatStr = "#,##0"
                 .SyosuKeta = 0
             End With
-            ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+            FK12.gusrFK12_ColPivt.Add(typCol)
 
             typCol = Nothing
             With typCol
                 .JpnColNm = "ケース"
                 .SqlColNm = "B.CASE_SUR "
                 .SaveColNm = "CASE_SUR"
-                .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+                .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
                 .FormatStr = "#,##0"
                 .SyosuKeta = 0
             End With
-            ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+            FK12.gusrFK12_ColPivt.Add(typCol)
 
         End If
 
@@ -355,22 +355,22 @@ Partial Public Class InOutDetailForm
             ' Detail code 711 has no outgoing quantity. Every other code counts as outgoing.
             .SqlColNm = "(CASE B.DENKU_CD WHEN '711' THEN Null ELSE B.SUR END) AS SUR_SYU "
             .SaveColNm = "SUR_SYU"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = FK01.gstrFmtSurSyosuDisp
             .SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         '重量
         typCol = Nothing
         With typCol
             .JpnColNm = "出庫_重量"
             .SqlColNm = "(CASE B.DENKU_CD WHEN '711' THEN Null ELSE B.JUR END) AS JUR_SYU "
             .SaveColNm = "JUR_SYU"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = FK01.gstrFmtJurSyosuDisp
             .SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         'ピボットエクセルのエクスポート数量
         typCol = Nothing
         With typCol
@@ -380,42 +380,42 @@ Partial Public Class InOutDetailForm
             ' SUR_SYU Null and SUR_NYU 10.
             .SqlColNm = "(CASE B.DENKU_CD WHEN '710' THEN B.SUR WHEN '711' THEN B.SUR ELSE Null END) AS SUR_NYU "
             .SaveColNm = "SUR_NYU"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = FK01.gstrFmtSurSyosuDisp
             .SyosuKeta = FK01.gKetaSUR_SYOSU_DISP
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
         'ピボットエクセルのエクスポート重量
         typCol = Nothing
         With typCol
             .JpnColNm = "入庫_重量"
             .SqlColNm = "(CASE B.DENKU_CD WHEN '710' THEN B.JUR WHEN '711' THEN B.JUR ELSE Null END) AS SUR_JUR "
             .SaveColNm = "JUR_NYU"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = FK01.gstrFmtJurSyosuDisp
             .SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "単位名"
             .SqlColNm = "B.TANI_NM "
             .SaveColNm = "TANI_NM"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "単価"
             .SqlColNm = "B.TANKA "
             .SaveColNm = "TANKA"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = FK01.gstrFmtTankaSyosuDisp
             .SyosuKeta = FK01.gKetaTANKA_SYOSU_DISP
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         '金額
         typCol = Nothing
@@ -423,58 +423,58 @@ Partial Public Class InOutDetailForm
             .JpnColNm = "金額"
             .SqlColNm = " B.KIN "
             .SaveColNm = "KIN"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             ' SyosuKeta stays at its reset value of zero here, so the header step gives this
             ' column the "#,##0" format.
             .FormatStr = "#,##0"
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "税抜金額"
             .SqlColNm = " B.ZEIOFF "
             .SaveColNm = "ZEIOFF"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral
+            .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = "#,##0"
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "備考１"
             .SqlColNm = "B.BIKOU "
             .SaveColNm = "BIKOU"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "備考２"
             .SqlColNm = "B.BIKOU2 "
             .SaveColNm = "BIKOU2"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "マーク"
             .SqlColNm = "B.CHECK_MK "
             .SaveColNm = "CHECK_MK"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
             .JpnColNm = "入力担当者コード"
             .SqlColNm = "B.INPMAN "
             .SaveColNm = "INPMAN"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         ' Each product category column is added only when its label is set, so the column count
         ' depends on configuration.
@@ -484,9 +484,9 @@ Partial Public Class InOutDetailForm
                 .JpnColNm = "商品区分." & FK01.gstrHIN_KBN1
                 .SqlColNm = "HN.HIN_KBN1 "
                 .SaveColNm = "HIN_KBN1"
-                .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+                .XlsDataType = FK12.enmExpExcelFormat.xlText
             End With
-            ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+            FK12.gusrFK12_ColPivt.Add(typCol)
         End If
         If FK01.gstrHIN_KBN2 <> "" Then
             typCol = Nothing
@@ -494,9 +494,9 @@ Partial Public Class InOutDetailForm
                 .JpnColNm = "商品区分." & FK01.gstrHIN_KBN2
                 .SqlColNm = "HN.HIN_KBN2 "
                 .SaveColNm = "HIN_KBN2"
-                .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+                .XlsDataType = FK12.enmExpExcelFormat.xlText
             End With
-            ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+            FK12.gusrFK12_ColPivt.Add(typCol)
         End If
         If FK01.gstrHIN_KBN3 <> "" Then
             typCol = Nothing
@@ -504,9 +504,9 @@ Partial Public Class InOutDetailForm
                 .JpnColNm = "商品区分." & FK01.gstrHIN_KBN3
                 .SqlColNm = "HN.HIN_KBN3 "
                 .SaveColNm = "HIN_KBN3"
-                .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+                .XlsDataType = FK12.enmExpExcelFormat.xlText
             End With
-            ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+            FK12.gusrFK12_ColPivt.Add(typCol)
         End If
         If FK01.gstrHIN_KBN4 <> "" Then
             typCol = Nothing
@@ -514,9 +514,9 @@ Partial Public Class InOutDetailForm
                 .JpnColNm = "商品区分." & FK01.gstrHIN_KBN4
                 .SqlColNm = "HN.HIN_KBN4 "
                 .SaveColNm = "HIN_KBN4"
-                .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+                .XlsDataType = FK12.enmExpExcelFormat.xlText
             End With
-            ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+            FK12.gusrFK12_ColPivt.Add(typCol)
         End If
         If FK01.gstrHIN_KBN5 <> "" Then
             typCol = Nothing
@@ -524,9 +524,9 @@ Partial Public Class InOutDetailForm
                 .JpnColNm = "商品区分." & FK01.gstrHIN_KBN5
                 .SqlColNm = "HN.HIN_KBN5 "
                 .SaveColNm = "HIN_KBN5"
-                .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+                .XlsDataType = FK12.enmExpExcelFormat.xlText
             End With
-            ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+            FK12.gusrFK12_ColPivt.Add(typCol)
         End If
 
         '倉庫区分
@@ -539,9 +539,9 @@ Partial Public Class InOutDetailForm
                                               "WHEN 1 THEN '自社' " & _
                                               "WHEN 2 THEN '預け' ELSE '' END AS SYU_SOUKO_KBN "
             .SaveColNm = "SYU_SOUKO_KBN"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
         typCol = Nothing
         With typCol
@@ -550,9 +550,9 @@ Partial Public Class InOutDetailForm
                                               "WHEN 1 THEN '自社' " & _
                                               "WHEN 2 THEN '預け' ELSE '' END AS NYU_SOUKO_KBN "
             .SaveColNm = "NYU_SOUKO_KBN"
-            .XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlText
+            .XlsDataType = FK12.enmExpExcelFormat.xlText
         End With
-        ExportColumnDefs.gusrFK12_ColPivt.Add(typCol)
+        FK12.gusrFK12_ColPivt.Add(typCol)
 
     End Sub
 
@@ -596,21 +596,21 @@ Partial Public Class InOutDetailForm
 
             ' The header and data are driven by gusrFK12_ColSelect, not by the pivot list built
             ' above. The selection order must match the column order of the result table.
-            For intCol2 As Integer = 0 To UBound(ExportColumnDefs.gusrFK12_ColSelect)
+            For intCol2 As Integer = 0 To UBound(FK12.gusrFK12_ColSelect)
 
-                Ws.Cells(intRow, intCol2 + 1).Value = ExportColumnDefs.gusrFK12_ColSelect(intCol2).JpnColNm
+                Ws.Cells(intRow, intCol2 + 1).Value = FK12.gusrFK12_ColSelect(intCol2).JpnColNm
 
                 '列の書式を設定
-                Select Case ExportColumnDefs.gusrFK12_ColSelect(intCol2).XlsDataType
+                Select Case FK12.gusrFK12_ColSelect(intCol2).XlsDataType
 
-                    Case ExportColumnDefs.enmExpExcelFormat.xlGeneral
-                        If ExportColumnDefs.gusrFK12_ColSelect(intCol2).SyosuKeta = 0 Then
+                    Case FK12.enmExpExcelFormat.xlGeneral
+                        If FK12.gusrFK12_ColSelect(intCol2).SyosuKeta = 0 Then
                             ' Columns are formatted once, at the column level, so every data row
                             ' inherits the format.
                             Ws.Column(intCol2 + 1).Style.Numberformat.Format = "#,##0"
                         Else
                             ' Decimal places come from SyosuKeta. For example, 2 gives "#,##0.00".
-                            Ws.Column(intCol2 + 1).Style.Numberformat.Format = "#,##0." & New String("0"c, ExportColumnDefs.gusrFK12_ColSelect(intCol2).SyosuKeta)
+                            Ws.Column(intCol2 + 1).Style.Numberformat.Format = "#,##0." & New String("0"c, FK12.gusrFK12_ColSelect(intCol2).SyosuKeta)
                         End If
 
                     Case Else
@@ -633,7 +633,7 @@ Partial Public Class InOutDetailForm
 
                 Dim drTarget As DataRow = PI_ds.Tables(0).Rows(intDtRow)
 
-                For intCol3 As Integer = 0 To UBound(ExportColumnDefs.gusrFK12_ColSelect)
+                For intCol3 As Integer = 0 To UBound(FK12.gusrFK12_ColSelect)
 
                     ' Result-table columns are offset by two from the selection list. The first
                     ' two columns of the table are never written. For example, selection index 0
@@ -641,8 +641,8 @@ Partial Public Class InOutDetailForm
                     intDtCol = intCol3 + 2
 
                     'フォーマットを指定する場合（数字型の場合）
-                    If ExportColumnDefs.gusrFK12_ColSelect(intCol3).XlsDataType = ExportColumnDefs.enmExpExcelFormat.xlGeneral And _
-                       ExportColumnDefs.gusrFK12_ColSelect(intCol3).FormatStr <> "" Then
+                    If FK12.gusrFK12_ColSelect(intCol3).XlsDataType = FK12.enmExpExcelFormat.xlGeneral And _
+                       FK12.gusrFK12_ColSelect(intCol3).FormatStr <> "" Then
 
                         If Not drTarget.IsNull(intDtCol) Then
                             Ws.Cells(intRow, intCol3 + 1).Value = drTarget.Item(intDtCol)
@@ -662,12 +662,12 @@ Partial Public Class InOutDetailForm
                             ' one line in the cell.
                             Dim strWK As String = Replace(CType(drTarget.Item(intDtCol), String), vbCrLf, " ")
 
-                            Select Case ExportColumnDefs.gusrFK12_ColSelect(intCol3).XlsDataType
+                            Select Case FK12.gusrFK12_ColSelect(intCol3).XlsDataType
 
-                                Case ExportColumnDefs.enmExpExcelFormat.xlYmd, ExportColumnDefs.enmExpExcelFormat.xlYm
+                                Case FK12.enmExpExcelFormat.xlYmd, FK12.enmExpExcelFormat.xlYm
                                     Ws.Cells(intRow, intCol3 + 1).Value = Com06_DayFmt(strWK)
 
-                                Case ExportColumnDefs.enmExpExcelFormat.xl99ToDD
+                                Case FK12.enmExpExcelFormat.xl99ToDD
                                     ' Values of type xl99ToDD are converted by Com06_99toDD before
                                     ' the common date formatting.
                                     Ws.Cells(intRow, intCol3 + 1).Value = Com06_DayFmt(Com06_99toDD(strWK))

@@ -280,7 +280,7 @@ Partial Public Class ProductionDetailForm
                 Exit Sub
             End If
 
-            nRtn = Export_ExcelDirect(ds, ExportColumns.gstrFK12_ExportFileNm, ErrMsg)
+            nRtn = Export_ExcelDirect(ds, FK12.gstrFK12_ExportFileNm, ErrMsg)
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)

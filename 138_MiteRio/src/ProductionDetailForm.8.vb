@@ -35,17 +35,17 @@ Partial Public Class ProductionDetailForm
         '    　　SaveColNm ：キャッシュ作成時のフィールド名
         '    　　XLsDataType :EXCEL出力セルフォーマット
 
-        gusrFK12_ColPivt = New List(Of ExportColumns.gtypExpCol)
+        gusrFK12_ColPivt = New List(Of FK12.gtypExpCol)
 
 
         '-----------------生産データNo----------------
 
-        Dim wtypCol As ExportColumns.gtypExpCol
+        Dim wtypCol As FK12.gtypExpCol
         ' Each entry is one export column, and list order is column order. The list is rebuilt
         ' from empty on every call, so no entries carry over from an earlier call. SaveColNm must
         ' be unique in the list. The KAN_ prefix and the _FS suffix keep header (H) fields apart
         ' from detail (B) fields of the same name.
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "生産データNo"
         wtypCol.SqlColNm = "H.DATA_NO "
         wtypCol.SaveColNm = "DATA_NO"
@@ -53,7 +53,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------生産伝票No--------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "生産伝票No"
         wtypCol.SqlColNm = "H.DEN_NO "
         wtypCol.SaveColNm = "DEN_NO"
@@ -61,7 +61,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------完成品コード・完成品略名-------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品コード・完成品略名"
         wtypCol.SqlColNm = "(H.KANSEIHIN_CD + ' ' + KanHN.HIN_RM) AS KANSEIHIN_CD_RM "
         wtypCol.SaveColNm = "KANSEIHIN_CD_RM"
@@ -69,7 +69,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------完成品LotNo----------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品LotNo"
         wtypCol.SqlColNm = "H.LOT_NO AS KAN_LOT_NO "
         wtypCol.SaveColNm = "KAN_LOT_NO"
@@ -77,7 +77,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------完成品Lot連番----------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品Lot連番"
         ' A Lot sequence number of 0 is exported as an empty string. Any other value is exported
         ' as text, not as a number.
@@ -88,7 +88,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------完成品賞味期限---------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品賞味期限"
         wtypCol.SqlColNm = "H.SELL_BY_YMD "
         wtypCol.SaveColNm = "SELL_BY_YMD_FS"
@@ -96,7 +96,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------倉庫コード・倉庫略名--------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "倉庫コード・倉庫略名"
         ' IsNull on the name keeps the code visible when there is no matching warehouse row.
         ' Without it the whole concatenation would come back null.
@@ -106,7 +106,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------数量 --------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "数量"
         wtypCol.SqlColNm = "H.SUR AS KAN_SUR "
         wtypCol.SaveColNm = "KAN_SUR"
@@ -118,7 +118,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '-----------------重量------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "重量"
         wtypCol.SqlColNm = "H.JUR AS KAN_JUR "
         wtypCol.SaveColNm = "KAN_JUR"
@@ -128,7 +128,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------受入単価------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "受入単価"
         wtypCol.SqlColNm = "H.TANKA AS KAN_TANKA "
         wtypCol.SaveColNm = "KAN_TANKA"
@@ -138,7 +138,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------受入金額----------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "受入金額"
         wtypCol.SqlColNm = " H.KIN AS KAN_KIN "
         wtypCol.SaveColNm = "KAN_KIN"
@@ -150,7 +150,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------決算年月日------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "決算年月日"
         wtypCol.SqlColNm = "H.SETL_YMD "
         wtypCol.SaveColNm = "SETL_YMD"
@@ -158,7 +158,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------伝票年月------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "伝票年月"
         ' The conversion keeps only the first six characters of the stored date, for the
         ' year-month column. The full date is exported separately as DEN_YMD.
@@ -168,7 +168,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------伝票日付------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "伝票日付"
         wtypCol.SqlColNm = "H.DEN_YMD "
         wtypCol.SaveColNm = "DEN_YMD"
@@ -176,7 +176,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------開始年月------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "開始年月"
         wtypCol.SqlColNm = "CONVERT(CHAR(6), H.START_YMD) AS START_YM "
         wtypCol.SaveColNm = "START_YM"
@@ -184,7 +184,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------出庫日--------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "出庫日"
         wtypCol.SqlColNm = "H.START_YMD "
         wtypCol.SaveColNm = "START_YMD"
@@ -192,7 +192,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------終了年月------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "終了年月"
         wtypCol.SqlColNm = "CONVERT(CHAR(6), H.END_YMD) AS END_YM "
         wtypCol.SaveColNm = "END_YM"
@@ -200,7 +200,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------入庫日--------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "入庫日"
         wtypCol.SqlColNm = "H.END_YMD "
         wtypCol.SaveColNm = "END_YMD"
@@ -208,7 +208,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------営業担当コード・担当略名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "営業担当コード・担当略名"
         wtypCol.SqlColNm = "(H.TAN_CD + ' ' + IsNull(TN.TAN_RM, '')) AS TAN_CD_RM "
         wtypCol.SaveColNm = "TAN_CD_RM"
@@ -216,7 +216,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------部課コード・部課略名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "部課コード・部課略名"
         wtypCol.SqlColNm = "(H.BUKA_CD + ' ' + IsNull(BK.BUKA_RM, '')) AS BUKA_CD_RM "
         wtypCol.SaveColNm = "BUKA_CD_RM"
@@ -224,7 +224,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------事業所コード・事業所略名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "事業所コード・事業所略名"
         wtypCol.SqlColNm = "(H.JIGYOU_CD + ' ' + IsNull(JG.JIGYOU_RM, '')) AS JIGYOU_CD_RM "
         wtypCol.SaveColNm = "JIGYOU_CD_RM"
@@ -232,7 +232,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '---------------完成品区分1ｺｰﾄﾞ・区分１名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         ' The header text comes from the configured category labels, so it changes with the
         ' settings while the cache field name stays fixed.
         wtypCol.JpnColNm = "完成品_" & gstrHIN_BNR1 & "ｺｰﾄﾞ・" & gstrHIN_BNR1 & "名"
@@ -242,7 +242,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '---------------完成品区分2ｺｰﾄﾞ・区分２名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品_" & gstrHIN_BNR2 & "ｺｰﾄﾞ・" & gstrHIN_BNR2 & "名"
         wtypCol.SqlColNm = "(KanHN.HIN_BNR_CD2 + ' ' + IsNull(KanHNB2.HIN_BNR_NM, '')) AS KAN_HIN_BNR_CD_NM2 "
         wtypCol.SaveColNm = "KAN_HIN_BNR_CD_NM2"
@@ -250,7 +250,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '---------------完成品区分3ｺｰﾄﾞ・区分３名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品_" & gstrHIN_BNR3 & "ｺｰﾄﾞ・" & gstrHIN_BNR3 & "名"
         wtypCol.SqlColNm = "(KanHN.HIN_BNR_CD3 + ' ' + IsNull(KanHNB3.HIN_BNR_NM, '')) AS KAN_HIN_BNR_CD_NM3 "
         wtypCol.SaveColNm = "KAN_HIN_BNR_CD_NM3"
@@ -258,7 +258,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '---------------完成品区分4ｺｰﾄﾞ・区分４名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品_" & gstrHIN_BNR4 & "ｺｰﾄﾞ・" & gstrHIN_BNR4 & "名"
         wtypCol.SqlColNm = "(KanHN.HIN_BNR_CD4 + ' ' + IsNull(KanHNB4.HIN_BNR_NM, '')) AS KAN_HIN_BNR_CD_NM4 "
         wtypCol.SaveColNm = "KAN_HIN_BNR_CD_NM4"
@@ -266,7 +266,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '---------------完成品区分5ｺｰﾄﾞ・区分５名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品_" & gstrHIN_BNR5 & "ｺｰﾄﾞ・" & gstrHIN_BNR5 & "名"
         wtypCol.SqlColNm = "(KanHN.HIN_BNR_CD5 + ' ' + IsNull(KanHNB5.HIN_BNR_NM, '')) AS KAN_HIN_BNR_CD_NM5 "
         wtypCol.SaveColNm = "KAN_HIN_BNR_CD_NM5"
@@ -274,7 +274,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '---------------完成品区分6ｺｰﾄﾞ・区分６名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "完成品_" & gstrHIN_BNR6 & "ｺｰﾄﾞ・" & gstrHIN_BNR6 & "名"
         wtypCol.SqlColNm = "(KanHN.HIN_BNR_CD6 + ' ' + IsNull(KanHNB6.HIN_BNR_NM, '')) AS KAN_HIN_BNR_CD_NM6 "
         wtypCol.SaveColNm = "KAN_HIN_BNR_CD_NM6"
@@ -282,7 +282,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------伝区・伝区略称------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "伝区・伝区略称"
         wtypCol.SqlColNm = "(B.DENKU_CD + ' ' + DN.DENKU_RM) AS DENKU_CD_NM "
         wtypCol.SaveColNm = "DENKU_CD_NM"
@@ -294,7 +294,7 @@ Partial Public Class ProductionDetailForm
             ' This column exists only when warehouses are in use, so every later column shifts by
             ' one position depending on that setting. Dataset column positions must follow the
             ' same condition.
-            wtypCol = New ExportColumns.gtypExpCol
+            wtypCol = New FK12.gtypExpCol
             wtypCol.JpnColNm = "倉庫コード・倉庫略名"
             wtypCol.SqlColNm = "(B.SOUKO_CD + ' ' + IsNull(SO.SOUKO_RM, '')) AS SOUKO_CD_RM "
             wtypCol.SaveColNm = "SOUKO_CD_RM"
@@ -303,7 +303,7 @@ Partial Public Class ProductionDetailForm
         End If
 
         '----------------部品コード・部品略名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "部品コード・部品略名"
         wtypCol.SqlColNm = "(B.HIN_CD + ' '  + HN.HIN_RM) AS HIN_CD_RM "
         wtypCol.SaveColNm = "HIN_CD_RM"
@@ -311,7 +311,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------規格------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = gstrKIKAKU_TITLE
         wtypCol.SqlColNm = "B.KIKAKU "
         wtypCol.SaveColNm = "KIKAKU"
@@ -319,7 +319,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------材料LotNo------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "材料LotNo"
         wtypCol.SqlColNm = "B.LOT_NO"
         wtypCol.SaveColNm = "LOT_NO"
@@ -327,7 +327,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------材料Lot連番------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "材料Lot連番"
         wtypCol.SqlColNm = "(CASE B.LOT_RENBAN WHEN 0 THEN '' ELSE CONVERT(VARCHAR(12), B.LOT_RENBAN) END) " & _
                             "AS LOT_RENBAN "
@@ -336,7 +336,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------材料賞味期限------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "材料賞味期限"
         wtypCol.SqlColNm = "B.SELL_BY_YMD "
         wtypCol.SaveColNm = "SELL_BY_YMD"
@@ -344,7 +344,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------原単価区分名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "原単価区分名"
         ' For the ZEIKIN item code this field is blanked. Every other item code passes G_TANKA_FL
         ' through unchanged.
@@ -354,7 +354,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------構成数量------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "構成数量"
         wtypCol.SqlColNm = "B.KOUSEI_SUR "
         wtypCol.SaveColNm = "KOUSEI_SUR"
@@ -364,7 +364,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------所要数量------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "所要数量"
         wtypCol.SqlColNm = "B.SUR "
         wtypCol.SaveColNm = "SUR"
@@ -374,7 +374,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------単位名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "単位名"
         wtypCol.SqlColNm = "B.TANI_NM "
         wtypCol.SaveColNm = "TANI_NM"
@@ -382,7 +382,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------所要重量------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "所要重量"
         wtypCol.SqlColNm = "B.JUR "
         wtypCol.SaveColNm = "JUR"
@@ -392,7 +392,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------重量単位名------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "重量単位名"
         wtypCol.SqlColNm = "HN.JUR_TANI_NM "
         wtypCol.SaveColNm = "JUR_TANI_NM"
@@ -400,7 +400,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------払出単価------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "払出単価"
         wtypCol.SqlColNm = "B.TANKA "
         wtypCol.SaveColNm = "TANKA"
@@ -410,7 +410,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------払出金額------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "払出金額"
         wtypCol.SqlColNm = " B.KIN "
         wtypCol.SaveColNm = "KIN"
@@ -419,7 +419,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------材料備考１------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "材料備考１"
         wtypCol.SqlColNm = "B.BIKOU "
         wtypCol.SaveColNm = "BIKOU"
@@ -427,7 +427,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------材料備考２------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "材料備考２"
         wtypCol.SqlColNm = "B.BIKOU2 "
         wtypCol.SaveColNm = "BIKOU2"
@@ -435,7 +435,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------マーク------------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "マーク"
         wtypCol.SqlColNm = "B.CHECK_MK "
         wtypCol.SaveColNm = "CHECK_MK"
@@ -443,7 +443,7 @@ Partial Public Class ProductionDetailForm
         gusrFK12_ColPivt.Add(wtypCol)
 
         '----------------入力担当者コード------------------
-        wtypCol = New ExportColumns.gtypExpCol
+        wtypCol = New FK12.gtypExpCol
         wtypCol.JpnColNm = "入力担当者コード"
         wtypCol.SqlColNm = "B.INPMAN "
         wtypCol.SaveColNm = "INPMAN"
@@ -455,7 +455,7 @@ Partial Public Class ProductionDetailForm
             ' A material category column is added only when its label is set, and the label
             ' becomes part of the header. The column count therefore varies with the
             ' configuration.
-            wtypCol = New ExportColumns.gtypExpCol
+            wtypCol = New FK12.gtypExpCol
             wtypCol.JpnColNm = "材料_商品区分." & gstrHIN_KBN1
             wtypCol.SqlColNm = "HN.HIN_KBN1 "
             wtypCol.SaveColNm = "HIN_KBN1"
@@ -464,7 +464,7 @@ Partial Public Class ProductionDetailForm
         End If
 
         If gstrHIN_KBN2 <> "" Then
-            wtypCol = New ExportColumns.gtypExpCol
+            wtypCol = New FK12.gtypExpCol
             wtypCol.JpnColNm = "材料_商品区分." & gstrHIN_KBN2
             wtypCol.SqlColNm = "HN.HIN_KBN2 "
             wtypCol.SaveColNm = "HIN_KBN2"
@@ -472,7 +472,7 @@ Partial Public Class ProductionDetailForm
             gusrFK12_ColPivt.Add(wtypCol)
         End If
         If gstrHIN_KBN3 <> "" Then
-            wtypCol = New ExportColumns.gtypExpCol
+            wtypCol = New FK12.gtypExpCol
             wtypCol.JpnColNm = "材料_商品区分." & gstrHIN_KBN3
             wtypCol.SqlColNm = "HN.HIN_KBN3 "
             wtypCol.SaveColNm = "HIN_KBN3"
@@ -480,7 +480,7 @@ Partial Public Class ProductionDetailForm
             gusrFK12_ColPivt.Add(wtypCol)
         End If
         If gstrHIN_KBN4 <> "" Then
-            wtypCol = New ExportColumns.gtypExpCol
+            wtypCol = New FK12.gtypExpCol
             wtypCol.JpnColNm = "材料_商品区分." & gstrHIN_KBN4
             wtypCol.SqlColNm = "HN.HIN_KBN4 "
             wtypCol.SaveColNm = "HIN_KBN4"
@@ -488,7 +488,7 @@ Partial Public Class ProductionDetailForm
             gusrFK12_ColPivt.Add(wtypCol)
         End If
         If gstrHIN_KBN5 <> "" Then
-            wtypCol = New ExportColumns.gtypExpCol
+            wtypCol = New FK12.gtypExpCol
             wtypCol.JpnColNm = "材料_商品区分." & gstrHIN_KBN5
             wtypCol.SqlColNm = "HN.HIN_KBN5 "
             wtypCol.SaveColNm = "HIN_KBN5"

@@ -362,9 +362,9 @@ Partial Public Class DirectDestinationForm
                             ' The master lookup covers every use category and a code range from
                             ' the code to itself, so an entry with the same code blocks the new
                             ' row whatever its use category.
-                            m_clsChokuso.m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.All
-                            m_clsChokuso.m_Joken.Cd1 = .Cells(r, m_cdCol).Text
-                            m_clsChokuso.m_Joken.Cd2 = .Cells(r, m_cdCol).Text
+                            m_clsChokuso.m_Joken.UseCategory = MstDef.defFindSiyoKbn.All
+                            m_clsChokuso.m_Joken.CodeFrom = .Cells(r, m_cdCol).Text
+                            m_clsChokuso.m_Joken.CodeTo = .Cells(r, m_cdCol).Text
                             iRes = m_clsChokuso.GetChokuso(pList, strErrMessage)
                             ' A GetChokuso result of 0 is treated as a match found. A negative
                             ' result is a lookup failure; no error cell is set then, so its
@@ -472,9 +472,9 @@ EndSub:
             If Not txtCd.ReadOnly Then
                 'マスタに対する重複チェック
                 m_clsChokuso.m_Joken.Initialize()
-                m_clsChokuso.m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.All
-                m_clsChokuso.m_Joken.Cd1 = txtCd.Text
-                m_clsChokuso.m_Joken.Cd2 = txtCd.Text
+                m_clsChokuso.m_Joken.UseCategory = MstDef.defFindSiyoKbn.All
+                m_clsChokuso.m_Joken.CodeFrom = txtCd.Text
+                m_clsChokuso.m_Joken.CodeTo = txtCd.Text
                 iRes = m_clsChokuso.GetChokuso(pList, strErrMessage)
                 If iRes < 0 Then
                     GoTo EndSub
@@ -557,7 +557,7 @@ EndSub:
                                 End If
                             End If
 
-                            If typInp.KousinSiji <> MstDef.defKousin.Non Then
+                            If typInp.KousinSiji <> MstDef.defKousin.Skip Then
 
                                 ' Delete records carry only the code; the other fields, including
                                 ' the business code used in the log line, are filled for Add and

@@ -56,7 +56,7 @@ Partial Public Class DirectDestinationForm
 
         ' The extra address lines are hidden when foreign use is off and are never shown again in
         ' this method.
-        If gunyGAIKOKU_RIYO = FKDef.genmGAIKOKU_RIYO.OFF Then
+        If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Nasi Then
             txtAdr3.Visible = False
             txtAdr4.Visible = False
         End If
@@ -111,11 +111,11 @@ Partial Public Class DirectDestinationForm
 
                 '条件クリア
                 m_clsChokuso.m_Joken.Initialize()
-                m_clsChokuso.m_Joken.Cd1 = txtCd.Text
-                m_clsChokuso.m_Joken.Cd2 = txtCd.Text
+                m_clsChokuso.m_Joken.CodeFrom = txtCd.Text
+                m_clsChokuso.m_Joken.CodeTo = txtCd.Text
                 ' All usage categories are searched, so a code whose record is marked unused is
                 ' still found and opens for editing rather than being treated as new.
-                m_clsChokuso.m_Joken.SiyoKbn = defFindSiyoKbn.All
+                m_clsChokuso.m_Joken.UseCategory = defFindSiyoKbn.All
 
                 Dim MstList As New List(Of CLS_M34_Chokuso.gtypChokuso)
                 intRtn = m_clsChokuso.GetChokuso(MstList, strMsg)

@@ -357,12 +357,12 @@ Public Class PrintOutputSettingsForm
             .m_Joken.Initialize()
 
             ' Codes are passed as typed, and either one may be empty.
-            .m_Joken.Cd1 = txtCd1.Text
-            .m_Joken.Cd2 = txtCd2.Text
-            ' SiyoKbn is assigned only when the box is checked. When it is unchecked, the value
+            .m_Joken.CodeFrom = txtCd1.Text
+            .m_Joken.CodeTo = txtCd2.Text
+            ' UseCategory is assigned only when the box is checked. When it is unchecked, the value
             ' left by Initialize applies.
             If chkSiyoKbn.Checked Then
-                .m_Joken.SiyoKbn = MstDef.defFindSiyoKbn.SiyoOn
+                .m_Joken.UseCategory = MstDef.defFindSiyoKbn.SiyoOn
             End If
         End With
     End Sub
@@ -409,7 +409,7 @@ Public Class PrintOutputSettingsForm
     Private Sub btnExcel_Click(sender As System.Object, e As System.EventArgs) Handles btnExcel.Click, btnText.Click
         Dim strErrMsg As String
 
-        Dim Db2ListFmt As FRM_FK09_001 = Nothing
+        Dim Db2ListFmt As MasterOutputForm = Nothing
 
         strErrMsg = ""
 
@@ -424,9 +424,9 @@ Public Class PrintOutputSettingsForm
             ' One handler serves both buttons and tells them apart by control Name, so renaming
             ' btnExcel would send it to text output.
             If CType(sender, Control).Name = "btnExcel" Then
-                Db2ListFmt = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "直送先")
+                Db2ListFmt = New MasterOutputForm(MstDef.defMstOutListType.Excel, "直送先")
             Else
-                Db2ListFmt = New FRM_FK09_001(MstDef.defMstOutListType.Text, "直送先")
+                Db2ListFmt = New MasterOutputForm(MstDef.defMstOutListType.Text, "直送先")
             End If
 
             '出力項目セット
@@ -459,7 +459,7 @@ Public Class PrintOutputSettingsForm
                 'テキストファイルを作成
                 FK01_WriteOpeLog("テキスト", "直送先コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
                 If MakeTxt(Db2ListFmt.m_SelCol, Db2ListFmt.m_FileName, _
-                           Db2ListFmt.m_ColTitle, Db2ListFmt.m_Kugiri, Db2ListFmt.m_Kakomi, strErrMsg) < 0 Then Exit Try
+                           Db2ListFmt.m_ColTitle, Db2ListFmt.Delimiter, Db2ListFmt.m_Kakomi, strErrMsg) < 0 Then Exit Try
 
                 ' Only text output reports completion; MakeExcel_Direct opens the workbook
                 ' instead.

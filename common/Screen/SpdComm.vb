@@ -307,6 +307,15 @@ Partial Public Module SpdComm
         Next
     End Sub
 
+    ''' <summary>子シートのアクティブセルの枠を見えるようにする（ChildWorkbookCreated の e.Workbook）</summary>
+    Public Sub SetFocusIndicator(ByVal PI_View As FarPoint.Win.Spread.SpreadView)
+        Dim sh As SheetView = PI_View.GetSheetView()
+        If sh Is Nothing Then Exit Sub
+        If sh.OperationMode = OperationMode.RowMode OrElse sh.OperationMode = OperationMode.ReadOnly Then Exit Sub
+        If sh.OperationMode = OperationMode.SingleSelect OrElse sh.OperationMode = OperationMode.MultiSelect Then Exit Sub
+        sh.OperationMode = OperationMode.Normal
+    End Sub
+
     ''' <summary>Enter / Shift+Enter をスプレッドに処理させない（画面の KeyDown で次のセルへ移るため）</summary>
     Public Sub ChangeInputmap(ByVal PI_Spread As FpSpread)
         DisableEnter(PI_Spread.GetInputMap(InputMapMode.WhenFocused))

@@ -360,5 +360,6 @@ Namespace FarPoint.Win.Spread.CellType
     <Serializable>
     Public Class EnhancedColumnHeaderRenderer
         Inherits BaseCellType
+        Public Property WordWrap As Boolean = True
     End Class
 End Namespace

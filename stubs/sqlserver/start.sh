@@ -16,6 +16,12 @@ LOG=${MSSQL_LOG:-/tmp/sqlserver-standin.log}
 PIDFILE=/tmp/sqlserver-standin.pid
 STATE=/tmp/sqlserver-standin.pg-started
 
+# The licence database's server, named in the code (038/114 CG_AMAZONINFO_SERVER), is pointed at
+# this machine, where the stand-in always refuses the licence login.
+for h in license-db.example dbserver.example; do
+    grep -q "[[:space:]]$h\$" /etc/hosts 2>/dev/null || echo "127.0.0.1 $h" >> /etc/hosts 2>/dev/null || true
+done
+
 if [ -f "$PIDFILE" ] && kill -0 "$(cat "$PIDFILE")" 2>/dev/null; then
     echo "SQL Server stand-in already running (pid $(cat "$PIDFILE"))"
     exit 0
