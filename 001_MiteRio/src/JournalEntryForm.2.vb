@@ -1,7 +1,7 @@
 Imports System.Drawing.Color
 Imports MiteRio.MDL_Main
 Imports MiteRio.CLS_C84_Daijin
-Imports AccountDefinitions
+Imports MiteRio.FKDef
 
 Partial Public Class JournalEntryForm
     Inherits System.Windows.Forms.Form

@@ -3,8 +3,8 @@ Option Explicit On
 Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 Imports SpdComm2
-Imports BusinessDefinitions
-Imports AppGlobals
+Imports MiteRio.FKDef
+Imports MiteRio.FK01
 #End Region
 
 Partial Public Class PurchaseHistoryForm

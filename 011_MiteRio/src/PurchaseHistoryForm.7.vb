@@ -5,7 +5,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.CalcEngine
 Imports GrapeCity.Win.Editors
 Imports System.Data.SqlClient
-Imports BusinessDefinitions
+Imports MiteRio.FKDef
 
 Partial Public Class PurchaseHistoryForm
     Inherits FRM_COM01_001

@@ -1,7 +1,7 @@
 Option Strict On
 
 Imports System.Text
-Imports FkCommon
+Imports MiteRio.FK01
 Imports Microsoft.VisualBasic.DateAndTime
 
 ''' <summary>

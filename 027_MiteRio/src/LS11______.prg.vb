@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.Threading
 Imports FkSiT
-Imports MiteRio.AppContext
+Imports MiteRio.FK01
 
 Module MDL_LS11_Main
 

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.Math
 Imports System.Diagnostics
-Imports MiteRio.FkMain
+Imports MiteRio.FK01
 Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields
 

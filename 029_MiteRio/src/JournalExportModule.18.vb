@@ -8,7 +8,7 @@ Imports GrapeCity.Win.Editors
 
 
 Imports MiteRio.FKCom01Def
-Imports MiteRio.FkDefs
+Imports MiteRio.FKDef
 Imports System.Data.OleDb
 Imports System.Text.RegularExpressions
 

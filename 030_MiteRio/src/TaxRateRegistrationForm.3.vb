@@ -5,8 +5,8 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 
-Imports FkDefinitions
-Imports FkCommon
+Imports MiteRio.FKDef
+Imports MiteRio.FK01
 Imports MiteRio.DB_Common
 Imports MiteRio.TextBoxClass
 

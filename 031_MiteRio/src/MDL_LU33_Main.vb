@@ -8,10 +8,6 @@ Module MDL_LU33_Main
     ''' </summary>
     Private m_mutex As Mutex
 
-    ''' <summary>
-    ''' 呼び出しパラメータの格納用変数
-    ''' </summary>
-    Public m_Joken As LedgerQueries.Joken
 
 
     Public m_frmSyori As FRM_COM09_001 = Nothing

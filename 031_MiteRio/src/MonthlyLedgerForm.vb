@@ -126,15 +126,15 @@ Public Class MonthlyLedgerForm
             txtCdTo.CdCheck()
 
             FK04.FK04_SetCombo_Jigyou(True, ErrMsg, cboJigyou)
-            FK04.FK04_GetComboSelectIndex(cboJigyou, m_Joken.JigyouCd, True, -1, 0)
+            FK04.FK04_GetComboSelectIndex(cboJigyou, m_Joken.BusinessCode, True, -1, 0)
 
             '帳票種類に応じて事業所の見出しを切り替える
-            If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+            If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                 lblJigyouTitle.Text = "請求先の事業所"
             Else
                 lblJigyouTitle.Text = "支払先の事業所"
             End If
-            If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.ikatu Then
+            If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                 cboZeiSyutuHou.SelectedIndex = 0
             Else
                 cboZeiSyutuHou.SelectedIndex = 1
@@ -288,9 +288,9 @@ Public Class MonthlyLedgerForm
 
         Try
             '請求書区分をセット
-            m_Joken.Tyohyo = CType(cboTyohyo.SelectedIndex, VoucherKind)
+            m_Joken.VoucherKind = CType(cboTyohyo.SelectedIndex, VoucherKind)
 
-            ' m_Joken.Tyohyo is set from the combo before the dialog opens. Only an OK result runs
+            ' m_Joken.VoucherKind is set from the combo before the dialog opens. Only an OK result runs
             ' the search; cancelling leaves the grid as it was.
             frmSyosai = New FRM_LU33_002
 
@@ -461,16 +461,16 @@ Public Class MonthlyLedgerForm
             m_intMonthSur = 0
 
             '共通クラスにセットされている情報を、メンバー変数にセットする
-            m_Joken.Tyohyo = CType(cboTyohyo.SelectedIndex, VoucherKind)
+            m_Joken.VoucherKind = CType(cboTyohyo.SelectedIndex, VoucherKind)
 
             '共通クラスにセットされている情報を、メンバー変数にセットする
             m_Joken.KikanFr = Trim(txtKikanFr.Text)
             m_Joken.KikanTo = Trim(txtKikanTo.Text)
-            m_Joken.CdFr = Trim(txtCdFr.Text)
-            m_Joken.CdTo = Trim(txtCdTo.Text)
-            m_Joken.JigyouCd = cboJigyou.SelectedItem.Tag
+            m_Joken.CodeFrom = Trim(txtCdFr.Text)
+            m_Joken.CodeTo = Trim(txtCdTo.Text)
+            m_Joken.BusinessCode = cboJigyou.SelectedItem.Tag
             ' The combo index is cast straight to genmZeiSansyutu, and WriteIni saves that index.
-            ' The item order must therefore follow the enum's values, with ikatu first as the
+            ' The item order must therefore follow the enum's values, with Denpyo (一括) first as the
             ' constructor assumes.
             m_Joken.ZeiSyutuHou = CType(cboZeiSyutuHou.SelectedIndex, FKDef.genmZeiSansyutu)
 
@@ -484,7 +484,7 @@ Public Class MonthlyLedgerForm
             ' first of the three stages on the progress form.
             m_frmSyori.SetBarValue(3, 0, 0)
 
-            If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+            If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                 If m_ds_UriSirKeshi IsNot Nothing Then
                     m_ds_UriSirKeshi.Dispose()
                     m_ds_UriSirKeshi = Nothing
@@ -983,7 +983,7 @@ CONTINUE_FOR:
             spdMain.ActiveSheet.RowCount = 0
             ' The headers are relabeled on every search, because the designer holds only the
             ' receivables labels.
-            If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+            If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                 spdMain.ActiveSheet.ColumnHeader.Cells(0, enmCol1.Cd).Text = "請求先コード"
                 spdMain.ActiveSheet.ColumnHeader.Cells(0, enmCol1.Rm).Text = "請求先略名"
                 spdMain.ActiveSheet.ColumnHeader.Cells(0, enmCol1.UriSir_Kin).Text = "売上額"
@@ -1301,7 +1301,7 @@ CONTINUE_FOR:
             m_prtJoken.Length = 0
             ' Unlike the print header, each condition goes on its own line here.
             m_prtJoken.AppendLine("期間: " & Com06.Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06.Com06_DayFmt(m_Joken.KikanTo) & " ")
-            If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+            If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                 m_prtJoken.AppendLine("請求先: " & txtCdFr.Text & " " & lblRmFr.Text & "～" & txtCdTo.Text & " " & lblRmTo.Text)
             Else
                 m_prtJoken.AppendLine("支払先: " & txtCdFr.Text & " " & lblRmFr.Text & "～" & txtCdTo.Text & " " & lblRmTo.Text)
@@ -1369,7 +1369,7 @@ CONTINUE_FOR:
             m_prtJoken.Length = 0
             ' The print header joins the conditions on one line.
             m_prtJoken.Append("期間: " & Com06.Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06.Com06_DayFmt(m_Joken.KikanTo) & " ")
-            If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+            If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                 m_prtJoken.Append("請求先: " & txtCdFr.Text & " " & lblRmFr.Text & "～" & txtCdTo.Text & " " & lblRmTo.Text)
             Else
                 m_prtJoken.Append("支払先: " & txtCdFr.Text & " " & lblRmFr.Text & "～" & txtCdTo.Text & " " & lblRmTo.Text)
@@ -1440,7 +1440,7 @@ CONTINUE_FOR:
         ' The combo index is compared straight with VoucherKind, so the item order must follow
         ' that enum. Switching type clears both code boxes and points them at the other master, so
         ' a code of one kind is not carried into the other.
-        If cboTyohyo.SelectedIndex = VoucherKind.Seikyu Then
+        If cboTyohyo.SelectedIndex = VoucherKind.SeqKake Then
             lblCdTitle.Text = "請求先"
             lblJigyouTitle.Text = "請求先の事業所"
 
@@ -1495,7 +1495,7 @@ CONTINUE_FOR:
                 ' The code range is checked only when both ends are filled, so either end may be
                 ' left empty without an error.
                 Me.ActiveControl = txtCdFr
-                If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+                If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                     ErrMsg = "請求先の範囲指定が不正です"
                 Else
                     ErrMsg = "支払先の範囲指定が不正です"
@@ -1658,12 +1658,12 @@ CONTINUE_FOR:
 
             '起動パラメータセット
             Dim strJigyouCd As String = ""
-            If m_Joken.JigyouCd = "" Then
+            If m_Joken.BusinessCode = "" Then
                 ' An empty office code is sent as the word Blank, so the space-separated argument
                 ' list keeps the same number of fields.
                 strJigyouCd = "Blank"
             Else
-                strJigyouCd = m_Joken.JigyouCd
+                strJigyouCd = m_Joken.BusinessCode
             End If
 
             'PG起動がかぶらないように未起動ならエントリーする
@@ -1671,9 +1671,9 @@ CONTINUE_FOR:
             Dim strParentPGID As String
             Dim wBlnFrmNew As Boolean
 
-            If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+            If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                 '得意先元帳画面を起動
-                If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+                If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                     ' In this branch the type is always Seikyu, so nTokuiFl is 1.
                     nTokuiFl = 1
                 Else
@@ -1746,7 +1746,7 @@ CONTINUE_FOR:
 
             Else
                 '仕入先元帳画面を起動
-                If m_Joken.Tyohyo = VoucherKind.ShaKake Then
+                If m_Joken.VoucherKind = VoucherKind.ShaKake Then
                     nTokuiFl = 1
                 Else
                     nTokuiFl = 0
@@ -1929,7 +1929,7 @@ CONTINUE_FOR:
                 .Cell("**条件", 0, 0).Value = m_prtJoken
                 .Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
-                If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+                If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                     ' idx has not been assigned yet and is 0, so these titles go into the first
                     ' page's header.
                     .Cell("**コードタイトル", 0, idx).Value = "請求先コード"
@@ -1938,7 +1938,7 @@ CONTINUE_FOR:
                     .Cell("**入金支払タイトル", 0, idx).Value = "入金額"
                     .Cell("**残高タイトル", 0, idx).Value = "売掛残高"
 
-                    If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+                    If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                         .Cell("**タイトル", 0, idx).Value = "請求先売掛月次元帳"
                     Else
                         .Cell("**タイトル", 0, idx).Value = "請求先前受月次元帳"
@@ -1950,7 +1950,7 @@ CONTINUE_FOR:
                     .Cell("**入金支払タイトル", 0, idx).Value = "支払額"
                     .Cell("**残高タイトル", 0, idx).Value = "買掛残高"
 
-                    If m_Joken.Tyohyo = VoucherKind.ShaKake Then
+                    If m_Joken.VoucherKind = VoucherKind.ShaKake Then
                         .Cell("**タイトル", 0, idx).Value = "支払先買掛月次元帳"
                     Else
                         .Cell("**タイトル", 0, idx).Value = "支払先前払月次元帳"
@@ -2103,14 +2103,14 @@ CONTINUE_FOR:
                 .Cell("**条件", 0, 0).Value = m_prtJoken
                 .Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
-                If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+                If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                     .Cell("**コードタイトル", 0, 0).Value = "請求先コード"
                     .Cell("**略名タイトル", 0, 0).Value = "請求先略名"
                     .Cell("**売上仕入タイトル", 0, 0).Value = "売上額"
                     .Cell("**入金支払タイトル", 0, 0).Value = "入金額"
                     .Cell("**残高タイトル", 0, 0).Value = "売掛残高"
 
-                    If m_Joken.Tyohyo = VoucherKind.Seikyu Then
+                    If m_Joken.VoucherKind = VoucherKind.SeqKake Then
                         .Cell("**タイトル", 0, 0).Value = "請求先売掛月次元帳"
                     Else
                         .Cell("**タイトル", 0, 0).Value = "請求先前受月次元帳"
@@ -2122,7 +2122,7 @@ CONTINUE_FOR:
                     .Cell("**入金支払タイトル", 0, 0).Value = "支払額"
                     .Cell("**残高タイトル", 0, 0).Value = "買掛残高"
 
-                    If m_Joken.Tyohyo = VoucherKind.ShaKake Then
+                    If m_Joken.VoucherKind = VoucherKind.ShaKake Then
                         .Cell("**タイトル", 0, 0).Value = "支払先買掛月次元帳"
                     Else
                         .Cell("**タイトル", 0, 0).Value = "支払先前払月次元帳"
@@ -2260,9 +2260,9 @@ CONTINUE_FOR:
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Jisya", strIniReadBuff) = 0 Then
                 ' The stored text is converted straight to JisyaSyuturyoku, so WriteIni must keep
                 ' writing the enum's numeric value.
-                m_Joken.Jisya = CType(strIniReadBuff, JisyaSyuturyoku)
+                m_Joken.SelfIssue = CType(strIniReadBuff, JisyaSyuturyoku)
             Else
-                m_Joken.Jisya = JisyaSyuturyoku.Include
+                m_Joken.SelfIssue = JisyaSyuturyoku.Include
             End If
 
             '請求先ごとに改ページするか
@@ -2327,7 +2327,7 @@ CONTINUE_FOR:
                 Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jogai_All0", "0")
             End If
 
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jisya", m_Joken.Jisya)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Jisya", m_Joken.SelfIssue)
 
             If m_Joken.KaiPage = True Then
                 Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "KaiPage", "1")

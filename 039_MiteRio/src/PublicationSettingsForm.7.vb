@@ -1,8 +1,8 @@
 Option Strict Off
 Option Explicit On
 
-Imports SharedDefinitions
-Imports MainDatabase
+Imports MiteRio.FKDef
+Imports MiteRio.FK01
 Imports MiteRio.Com05
 Imports MiteRio.SpdComm
 Imports MiteRio.MDL_FK30_WebReport

@@ -1,7 +1,7 @@
 Imports System.Text
 Imports Com01
 
-Imports AppGlobals
+Imports MiteRio.FK01
 
 Module MDL_M50_001
     Public m_frmSyori As FRM_COM09_001  '処理中ダイアログ

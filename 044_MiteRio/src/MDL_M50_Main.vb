@@ -1,6 +1,6 @@
 Imports System.Threading
 
-Imports AppGlobals
+Imports MiteRio.FK01
 
 Module MDL_M50_Main
     Public Const C_MSGBOX_TITLE As String = "倉庫登録"

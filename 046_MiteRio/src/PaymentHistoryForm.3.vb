@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 Imports GrapeCity.Win.Editors
 Imports SpdComm2
-Imports FlagDefinitions
+Imports MiteRio.FKDef
 Partial Public Class PaymentHistoryForm
     Inherits FRM_COM01_001
 

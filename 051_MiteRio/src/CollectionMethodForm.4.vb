@@ -1,7 +1,7 @@
 #Region "---------- Imports ----------"
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
-Imports MiteRio.AllocationDefinitions
+Imports MiteRio.FKDef
 #End Region
 
 Partial Public Class CollectionMethodForm

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
 
-Imports DbDefinitions
+Imports MiteRio.Com01Def
 
 ''' <summary>
 ''' Reads and writes C81_YAYOI rows, one per company, TENKI_KBN and DENKU_CD, together with columns

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports MiteRio.PrinterUtility
+Imports MiteRio.Com02
 Imports VB = Microsoft.VisualBasic
 Imports GrapeCity.Win.Editors
 Imports GrapeCity.Framework.Common

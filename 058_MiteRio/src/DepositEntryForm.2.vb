@@ -1,5 +1,5 @@
-Imports MiteRio.AccountingHelper
-Imports MiteRio.ExchangeRateModule
+Imports MiteRio.FK01
+Imports MiteRio.MDL_FK25
 Imports GrapeCity.Win.Editors
 Imports MiteRio.MDL_Main
 

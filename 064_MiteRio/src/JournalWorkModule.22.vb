@@ -1,8 +1,8 @@
 Option Strict Off
 Option Explicit On
 
-Imports CommonDefinitions
-Imports AppDefinitions
+Imports MiteRio.Com01Def
+Imports MiteRio.FKDef
 
 Partial Module JournalWorkModule
 

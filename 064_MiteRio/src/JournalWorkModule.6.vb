@@ -1,8 +1,8 @@
 Option Strict Off
 
 Imports System.Data.SqlClient
-Imports AppDefinitions
-Imports AppGlobals
+Imports MiteRio.FKDef
+Imports MiteRio.FK01
 
 Partial Module JournalWorkModule
 

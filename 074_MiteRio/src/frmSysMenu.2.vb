@@ -1,4 +1,4 @@
-Imports DataAccess
+Imports MiteRio.FK01
 Imports System.Text
 
 Partial Public Class frmSysMenu

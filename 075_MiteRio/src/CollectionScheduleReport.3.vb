@@ -1,6 +1,6 @@
 Imports System.Text
 
-Imports MiteRio.AppSession
+Imports MiteRio.FK01
 
 Partial Module CollectionScheduleReport
 

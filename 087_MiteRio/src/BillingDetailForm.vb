@@ -99,7 +99,7 @@ Public Class BillingDetailForm
 
             ' Exit Sub still runs Finally, which shows any message and sets DialogResult to
             ' Abort.
-            If FK26_GetData_Meisai(CType(m_seqskDr("SEQSK_CD"), String), strErrMsg) < 0 Then
+            If FK26.FK26_GetData_Meisai(CType(m_seqskDr("SEQSK_CD"), String), strErrMsg) < 0 Then
                 Exit Sub
             End If
 

@@ -561,25 +561,25 @@ Public Class FRM_LU11_001
             MDL_LU11_Main.m_frmSyori.SetBarValue(3, 0, 0)
 
             '-- 集計パラメータ設定
-            Call gusrFK26_Joken.Initialize()
-            gusrFK26_Joken.PgId = "LU11"
-            gusrFK26_Joken.SimeYmd = MDL_LU11_Main.m_Joken.SimeYmd
-            gusrFK26_Joken.onlyPreSime = MDL_LU11_Main.m_Joken.onlyPreSime
-            gusrFK26_Joken.NyukinGrpKbn = MDL_LU11_Main.m_Joken.NyukinGrpKbn
-            gusrFK26_Joken.SeqskCdFr = MDL_LU11_Main.m_Joken.SeqskCdFr
-            gusrFK26_Joken.SeqskCdTo = MDL_LU11_Main.m_Joken.SeqskCdTo
+            Call FK26.gusrFK26_Joken.Initialize()
+            FK26.gusrFK26_Joken.PgId = "LU11"
+            FK26.gusrFK26_Joken.SimeYmd = MDL_LU11_Main.m_Joken.SimeYmd
+            FK26.gusrFK26_Joken.onlyPreSime = MDL_LU11_Main.m_Joken.onlyPreSime
+            FK26.gusrFK26_Joken.NyukinGrpKbn = MDL_LU11_Main.m_Joken.NyukinGrpKbn
+            FK26.gusrFK26_Joken.SeqskCdFr = MDL_LU11_Main.m_Joken.SeqskCdFr
+            FK26.gusrFK26_Joken.SeqskCdTo = MDL_LU11_Main.m_Joken.SeqskCdTo
             ' These conditions are not read from this form's controls. They stay as m_Joken holds
             ' them, starting from the Initialize call in the constructor.
-            gusrFK26_Joken.TokskBnrCd1 = MDL_LU11_Main.m_Joken.TokskBnrCd1
-            gusrFK26_Joken.TanCd = MDL_LU11_Main.m_Joken.TanCd
-            gusrFK26_Joken.TokskKbn1 = MDL_LU11_Main.m_Joken.TokskKbn1
-            gusrFK26_Joken.TokskKbn2 = MDL_LU11_Main.m_Joken.TokskKbn2
-            gusrFK26_Joken.TokskKbn3 = MDL_LU11_Main.m_Joken.TokskKbn3
-            gusrFK26_Joken.TokskKbn4 = MDL_LU11_Main.m_Joken.TokskKbn4
-            gusrFK26_Joken.TokskKbn5 = MDL_LU11_Main.m_Joken.TokskKbn5
-            gusrFK26_Joken.JigyouCd = MDL_LU11_Main.m_Joken.JigyouCd
-            gusrFK26_Joken.FuyoFukumu = MDL_LU11_Main.m_Joken.FuyoFukumu
-            gusrFK26_Joken.Jogai = MDL_LU11_Main.m_Joken.Jogai
+            FK26.gusrFK26_Joken.TokskBnrCd1 = MDL_LU11_Main.m_Joken.TokskBnrCd1
+            FK26.gusrFK26_Joken.TanCd = MDL_LU11_Main.m_Joken.TanCd
+            FK26.gusrFK26_Joken.TokskKbn1 = MDL_LU11_Main.m_Joken.TokskKbn1
+            FK26.gusrFK26_Joken.TokskKbn2 = MDL_LU11_Main.m_Joken.TokskKbn2
+            FK26.gusrFK26_Joken.TokskKbn3 = MDL_LU11_Main.m_Joken.TokskKbn3
+            FK26.gusrFK26_Joken.TokskKbn4 = MDL_LU11_Main.m_Joken.TokskKbn4
+            FK26.gusrFK26_Joken.TokskKbn5 = MDL_LU11_Main.m_Joken.TokskKbn5
+            FK26.gusrFK26_Joken.JigyouCd = MDL_LU11_Main.m_Joken.JigyouCd
+            FK26.gusrFK26_Joken.FuyoFukumu = MDL_LU11_Main.m_Joken.FuyoFukumu
+            FK26.gusrFK26_Joken.Jogai = MDL_LU11_Main.m_Joken.Jogai
 
             If FK26_GetData_Seqsk(wstrErrMsg) < 0 Then Exit Try
 

@@ -224,10 +224,10 @@ Public Class FRM_LU11_002
                 ' Any value other than the four listed, including None, selects the all-output
                 ' button.
                 Select Case .Jogai
-                    Case enmFk26Jogai.Uri_Nyk_Seq_Zero : radJogai_Uri_Nyu_Sei_Zero.Checked = True
-                    Case enmFk26Jogai.Uri_Seq_Zero : radJogai_Uri_Sei_Zero.Checked = True
-                    Case enmFk26Jogai.Uri_Zero : radJogai_Uri_Zero.Checked = True
-                    Case enmFk26Jogai.Seq_Zero : radJogai_Sei_Zero.Checked = True
+                    Case FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero : radJogai_Uri_Nyu_Sei_Zero.Checked = True
+                    Case FK26.enmFk26Jogai.Uri_Seq_Zero : radJogai_Uri_Sei_Zero.Checked = True
+                    Case FK26.enmFk26Jogai.Uri_Zero : radJogai_Uri_Zero.Checked = True
+                    Case FK26.enmFk26Jogai.Seq_Zero : radJogai_Sei_Zero.Checked = True
                     Case Else : radJogai_None.Checked = True
                 End Select
 
@@ -264,11 +264,11 @@ Public Class FRM_LU11_002
                 ' The first checked button wins; if none is checked, None is stored, the same as
                 ' the Case Else when loading.
                 Select Case True
-                    Case radJogai_Uri_Nyu_Sei_Zero.Checked : .Jogai = enmFk26Jogai.Uri_Nyk_Seq_Zero
-                    Case radJogai_Uri_Sei_Zero.Checked : .Jogai = enmFk26Jogai.Uri_Seq_Zero
-                    Case radJogai_Uri_Zero.Checked : .Jogai = enmFk26Jogai.Uri_Zero
-                    Case radJogai_Sei_Zero.Checked : .Jogai = enmFk26Jogai.Seq_Zero
-                    Case Else : .Jogai = enmFk26Jogai.None
+                    Case radJogai_Uri_Nyu_Sei_Zero.Checked : .Jogai = FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero
+                    Case radJogai_Uri_Sei_Zero.Checked : .Jogai = FK26.enmFk26Jogai.Uri_Seq_Zero
+                    Case radJogai_Uri_Zero.Checked : .Jogai = FK26.enmFk26Jogai.Uri_Zero
+                    Case radJogai_Sei_Zero.Checked : .Jogai = FK26.enmFk26Jogai.Seq_Zero
+                    Case Else : .Jogai = FK26.enmFk26Jogai.None
                 End Select
 
             End With

@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports AppContext
+Imports MiteRio.FK01
 
 ''' <summary>
 ''' Copies master tables from a template company into the company held in

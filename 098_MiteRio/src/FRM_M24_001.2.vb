@@ -445,10 +445,10 @@ Partial Public Class FRM_M24_001
                 ' New rows default to current account type and "in use", with the code in columns
                 ' 6 and 20 and the name in 7 and 21, matching the code/name pairs the combo editor
                 ' expects.
-                kbn = CType(MstDef.E_KozaSyu.Toza, String)
+                kbn = CType(FKDef.genmKozaSyu.Toza, String)
                 .SetValue(curRow, 6, kbn)
                 .SetValue(curRow, 7, MstDef.GetValListNm(m_listKozaSyu, kbn))  '"当座"
-                kbn = CType(MstDef.E_SiyoKbn.Yes, String)
+                kbn = CType(FKDef.genmSiyoKbn.SiyoOn, String)
                 .Cells(curRow, 20).Text = kbn
                 .Cells(curRow, 21).Text = MstDef.GetValListNm(m_listSiyoKbn, kbn)
 

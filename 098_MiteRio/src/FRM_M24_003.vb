@@ -128,7 +128,7 @@ Public Class FRM_M24_003
     ''' </summary>
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
         Dim wMsgTtl As String = ""
-        Dim frmOut As FRM_FK09_001 = Nothing
+        Dim frmOut As MasterOutputForm = Nothing
         Try
             'テンプレートファイル存在チェック
             If Com05_CheckFileExist(FK01.gstrXlsDirNm & C_LST_FMT_FILENM, False) <> 0 Then
@@ -138,9 +138,9 @@ Public Class FRM_M24_003
 
             '出力ファイル選択画面呼び出し 
             If CType(sender, Control).Name = "btnExcel" Then
-                frmOut = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "口座")
+                frmOut = New MasterOutputForm(MstDef.defMstOutListType.Excel, "口座")
             Else
-                frmOut = New FRM_FK09_001(MstDef.defMstOutListType.Text, "口座")
+                frmOut = New MasterOutputForm(MstDef.defMstOutListType.Text, "口座")
             End If
 
             'リスト出力項目の設定
@@ -173,7 +173,7 @@ Public Class FRM_M24_003
                 End If
             Else
                 FK01_WriteOpeLog("テキスト", "口座コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
-                If MakeTxt(frmOut.m_SelCol, frmOut.m_FileName, frmOut.m_ColTitle, frmOut.m_Kugiri, frmOut.m_Kakomi, wMsgTtl) < 0 Then
+                If MakeTxt(frmOut.m_SelCol, frmOut.m_FileName, frmOut.m_ColTitle, frmOut.Delimiter, frmOut.m_Kakomi, wMsgTtl) < 0 Then
                     Exit Try
                 End If
                 ' Only text output gets a completion message. A negative return skips it.

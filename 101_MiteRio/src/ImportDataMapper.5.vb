@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports Definitions
+Imports MiteRio.FKDef
 
 Partial Module ImportDataMapper
 

@@ -1,4 +1,4 @@
-Imports Definitions
+Imports MiteRio.FKDef
 Imports MiteRio.SlipImportHelpers
 
 Partial Module MDL_C22_004_Uri

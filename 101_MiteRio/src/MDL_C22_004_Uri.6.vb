@@ -1,8 +1,8 @@
-Imports Definitions
-Imports SqlFormatter
-Imports RoundingUtil
-Imports AppGlobals
-Imports TaxRateModule
+Imports MiteRio.FKDef
+Imports MiteRio.Com06
+Imports MiteRio.Com07
+Imports MiteRio.FK01
+Imports MiteRio.MDL_FK14
 Imports CLS_D11_Uri
 
 Partial Module MDL_C22_004_Uri

@@ -2,10 +2,10 @@ Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 Imports MiteRio.SlipImportHelpers
 Imports FarPoint.Win.SpreadJ
-Imports AppGlobals
-Imports RoundingUtil
-Imports Definitions
-Imports TaxRateModule
+Imports MiteRio.FK01
+Imports MiteRio.Com07
+Imports MiteRio.FKDef
+Imports MiteRio.MDL_FK14
 Imports System.Data.SqlClient
 Imports System.Data.SqlTypes
 

@@ -105,7 +105,7 @@ Module InventoryBalanceModule
             ' For example, with 2 places, 0.333 + 0.333 gives 0.66, not 0.67.
             SQL.AppendLine("SUM(ROUND(R31.SUR," & gKetaSUR_SYOSU_CALC & ")) AS ZAN_SUR, ")
             SQL.AppendLine("SUM(ROUND(R31.JUR," & gKetaJUR_SYOSU_CALC & ")) AS ZAN_JUR, ")
-            ' For TANA_HOU = ERR_ this raw ZEIOFF sum is the final amount, because MakeWK_ZanKin
+            ' For TANA_HOU = SoukoMovingAvg this raw ZEIOFF sum is the final amount, because MakeWK_ZanKin
             ' skips those rows. For every other method it is overwritten.
             SQL.AppendLine("SUM(R31.ZEIOFF) AS ZAN_KIN, ")
             SQL.AppendLine("M52.TANA_HOU, ")
@@ -126,8 +126,8 @@ Module InventoryBalanceModule
             SQL.AppendLine("M52.KAISYA_CD = R31.KAISYA_CD ")
             SQL.AppendLine("WHERE  ")
             ' This WHERE test on the left-joined M52 makes items with no M52_HIN row drop out,
-            ' because NULL <> x is not true. JIKA_KISYA items are also left out.
-            SQL.AppendLine("M52.TANA_HOU <> " & genmTanaHou.JIKA_KISYA & " AND ")
+            ' because NULL <> x is not true. Lot items are also left out (GetZaikoLOT sums them).
+            SQL.AppendLine("M52.TANA_HOU <> " & genmTanaHou.Lot & " AND ")
             If gunyZAIKO_KJN = FKDef.genmZaikoKjn.HaitYmd Then
                 ' Both bounds are inclusive. When gunyZAIKO_KAISI_YMD holds the stored start date,
                 ' the opening rows from the last run are dated on it and are included here.
@@ -425,7 +425,7 @@ Module InventoryBalanceModule
             ' A last purchase price of 0 falls back to the item's HSIR_TNK_NUKI.
             SQL.AppendLine("	WHEN " & genmTanaHou.LastSir & "  THEN CASE LSR_TANKA WHEN 0 THEN HSIR_TNK_NUKI ELSE LSR_TANKA END ")
             ' A TANA_HOU value not listed here leaves TANKA NULL.
-            SQL.AppendLine("	WHEN " & genmTanaHou.ERR_ & " THEN 0 ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.SoukoMovingAvg & " THEN 0 ")
             SQL.AppendLine("	END ")
             SQL.AppendLine("	) ")
             SQL.AppendLine("ELSE ")
@@ -434,7 +434,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("	WHEN " & genmTanaHou.StandardCost & "  THEN HGEN_JUR_TNK_NUKI ")
             SQL.AppendLine("	WHEN " & genmTanaHou.ZaikoTnk & "  THEN ZAIKO_JUR_TNK_NUKI ")
             SQL.AppendLine("	WHEN " & genmTanaHou.LastSir & "  THEN CASE LSR_JUR_TANKA WHEN 0 THEN HSIR_JUR_TNK_NUKI ELSE LSR_JUR_TANKA END ")
-            SQL.AppendLine("	WHEN " & genmTanaHou.ERR_ & " THEN 0 ")
+            SQL.AppendLine("	WHEN " & genmTanaHou.SoukoMovingAvg & " THEN 0 ")
             SQL.AppendLine("	END ")
             SQL.AppendLine("	) ")
             SQL.AppendLine("END ) ")
@@ -475,8 +475,8 @@ Module InventoryBalanceModule
             SQL.AppendLine(" ROUND(ZAN_JUR * TANKA,0) ")
             SQL.AppendLine(" END")
             SQL.AppendLine("WHERE")
-            ' ERR_ rows keep the movement amount summed in MakeWK_All.
-            SQL.AppendLine(" TANA_HOU <> " & genmTanaHou.ERR_ & " AND ")
+            ' SoukoMovingAvg rows keep the movement amount summed in MakeWK_All.
+            SQL.AppendLine(" TANA_HOU <> " & genmTanaHou.SoukoMovingAvg & " AND ")
 
             SQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "'")
 

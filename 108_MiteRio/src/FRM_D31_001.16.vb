@@ -1,7 +1,7 @@
 Option Strict Off
 Imports ADODB
 
-Imports DbAccess
+Imports MiteRio.Com01
 Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 Imports JPNCALENDAR

@@ -1,9 +1,9 @@
 Imports System.ComponentModel
 Imports GrapeCity.Win.Editors
 Imports MiteRio.Com09
-Imports ControlHelpers
-Imports MiteRio.MasterCommon
-Imports MiteRio.MasterLookup
+Imports MiteRio.CtlDef
+Imports MiteRio.FK01
+Imports MiteRio.FK02
 Imports MiteRio.FK03Nsk
 Imports MiteRio.StockMovementSlips
 

@@ -7,7 +7,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
 Imports System.ComponentModel
-Imports MiteRio.MasterLookup
+Imports MiteRio.FK02
 Imports MiteRio.FK13
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _

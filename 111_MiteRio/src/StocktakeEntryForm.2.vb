@@ -2,7 +2,7 @@ Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Editors
-Imports FormatConstants
+Imports MiteRio.FK01
 
 Partial Public Class StocktakeEntryForm
     Inherits FRM_COM01_001

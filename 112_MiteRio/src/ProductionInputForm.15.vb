@@ -2,7 +2,7 @@ Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.CalcEngine
-Imports AppDefinitions
+Imports MiteRio.FKDef
 
 Partial Public Class ProductionInputForm
     Inherits FRM_COM01_001

@@ -6,9 +6,9 @@ Imports GrapeCity.Win.Input
 Imports GrapeCity.Win.Editors
 Imports FarPoint.Win
 Imports FarPoint.Win.Spread.Model
-Imports DenkuData
-Imports AppDefinitions
-Imports AppGlobals
+Imports MiteRio.FK07
+Imports MiteRio.FKDef
+Imports MiteRio.FK01
 Imports SpdComm2
 
 Partial Public Class ProductionInputForm

@@ -1,10 +1,10 @@
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
-Imports ItemMaster
-Imports DenkuData
+Imports MiteRio.FK02
+Imports MiteRio.FK07
 Imports FK13Lot
-Imports AppDefinitions
+Imports MiteRio.FKDef
 Imports SpdComm2
 
 Partial Public Class ProductionInputForm

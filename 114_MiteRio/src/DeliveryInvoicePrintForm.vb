@@ -1,7 +1,7 @@
 Option Explicit On
 
 Imports GrapeCity.Win.Editors
-Imports AppDefs
+Imports MiteRio.FKDef
 
 <Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class DeliveryInvoicePrintForm

@@ -355,7 +355,7 @@ Partial Public Class FRM_DL18_001
             '発行区分
             Select Case True
                 Case rdoHakkoAll.Checked : m_Joken.HakkoKbn = enmFk26HakkoKbn.All
-                Case rdoHakkoYet.Checked : m_Joken.HakkoKbn = enmFk26HakkoKbn.Yet
+                Case rdoHakkoYet.Checked : m_Joken.HakkoKbn = enmFk26HakkoKbn.Unissued
                 Case rdoHakkoAlready.Checked : m_Joken.HakkoKbn = enmFk26HakkoKbn.Already
             End Select
 

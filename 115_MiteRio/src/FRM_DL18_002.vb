@@ -281,13 +281,13 @@ Public Class FRM_DL18_002
 
                 '抽出条件 
                 Select Case .Jogai
-                    Case MDL_FK26_SEIQ.enmFk26Jogai.Uri_Nyk_Seq_Zero
+                    Case FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero
                         radJogai_Uri_Nyu_Sei_Zero.Checked = True
-                    Case MDL_FK26_SEIQ.enmFk26Jogai.Uri_Seq_Zero
+                    Case FK26.enmFk26Jogai.Uri_Seq_Zero
                         radJogai_Uri_Sei_Zero.Checked = True
-                    Case MDL_FK26_SEIQ.enmFk26Jogai.Uri_Zero
+                    Case FK26.enmFk26Jogai.Uri_Zero
                         radJogai_Uri_Zero.Checked = True
-                    Case MDL_FK26_SEIQ.enmFk26Jogai.Seq_Zero
+                    Case FK26.enmFk26Jogai.Seq_Zero
                         radJogai_Sei_Zero.Checked = True
                     ' Any unknown exclusion value shows as "output all".
                     Case Else
@@ -384,15 +384,15 @@ Public Class FRM_DL18_002
                 ' which stores None.
                 Select Case True
                     Case radJogai_Uri_Nyu_Sei_Zero.Checked
-                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Uri_Nyk_Seq_Zero
+                        .Jogai = FK26.enmFk26Jogai.Uri_Nyk_Seq_Zero
                     Case radJogai_Uri_Sei_Zero.Checked
-                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Uri_Seq_Zero
+                        .Jogai = FK26.enmFk26Jogai.Uri_Seq_Zero
                     Case radJogai_Uri_Zero.Checked
-                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Uri_Zero
+                        .Jogai = FK26.enmFk26Jogai.Uri_Zero
                     Case radJogai_Sei_Zero.Checked
-                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.Seq_Zero
+                        .Jogai = FK26.enmFk26Jogai.Seq_Zero
                     Case Else
-                        .Jogai = MDL_FK26_SEIQ.enmFk26Jogai.None
+                        .Jogai = FK26.enmFk26Jogai.None
                 End Select
 
                 Select Case True

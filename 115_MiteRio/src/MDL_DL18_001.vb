@@ -18,7 +18,7 @@ Module MDL_DL18_001
     Public Structure Joken
         '条件画面
         Public SimeYmd As String
-        Public HakkoKbn As MDL_FK26_SEIQ.enmFk26HakkoKbn
+        Public HakkoKbn As FK26.enmFk26HakkoKbn
         Public HakkoYmd As String
         Public Sort As enmSort
         Public onlyPreSime As Boolean
@@ -37,7 +37,7 @@ Module MDL_DL18_001
         Public koSort As enmKoSort
         Public gokeiUriOnly As Boolean
         Public FuyoFukumu As Boolean            '付帯費用を含む
-        Public Jogai As MDL_FK26_SEIQ.enmFk26Jogai
+        Public Jogai As FK26.enmFk26Jogai
         '小数点第１位が０の場合の印字指定
         Public SurInjiDecZero As enmInjiDecimalZero
         Public JurInjiDecZero As enmInjiDecimalZero
@@ -61,7 +61,7 @@ Module MDL_DL18_001
         '============================================================
         Public Sub Initialize()
             SimeYmd = ""
-            HakkoKbn = MDL_FK26_SEIQ.enmFk26HakkoKbn.Yet
+            HakkoKbn = FK26.enmFk26HakkoKbn.Unissued
             HakkoYmd = ""
             Sort = MDL_DL18_001.enmSort.SeqskCd
             onlyPreSime = True
@@ -80,7 +80,7 @@ Module MDL_DL18_001
             koSort = enmKoSort.TokskYmd
             gokeiUriOnly = False
             FuyoFukumu = False
-            Jogai = MDL_FK26_SEIQ.enmFk26Jogai.None
+            Jogai = FK26.enmFk26Jogai.None
             SurInjiDecZero = enmInjiDecimalZero.Space
             JurInjiDecZero = enmInjiDecimalZero.Space
             TankaInjiDecZero = enmInjiDecimalZero.Space

@@ -399,7 +399,7 @@ PROC_EXIT:
             Dim w_txt As Ctl_GcColorText = CType(sender, Ctl_GcColorText)
             ' Read-only fields never open the lookup.
             If w_txt.ReadOnly = True Then : Exit Sub : End If
-            Dim wtypHTUInfo As New List(Of gtypFK03Htu)
+            Dim wtypHTUInfo As New List(Of HtuRecord)
 
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
@@ -407,7 +407,7 @@ PROC_EXIT:
                     ' Marks the key handled so a Space press opens the lookup without typing a
                     ' space into the field.
                     e.Handled = True                                    'After I/F でSpaceが入力される対応
-                    w_cnt = FK03Htu.ShowSansyo(Me, wtypHTUInfo, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse)
+                    w_cnt = HtuLookup.ShowSansyo(Me, wtypHTUInfo, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse)
                     ' A result of 0 means a row was chosen, and the first returned row fills the
                     ' field. Any other result leaves the field unchanged.
                     If (w_cnt = 0) Then

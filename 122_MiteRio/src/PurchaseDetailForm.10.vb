@@ -86,8 +86,8 @@ Partial Public Class PurchaseDetailForm
 
                                 With gusrFK12_ColSelect(FldNo)
                                     Select Case .XlsDataType
-                                        Case enmExpExcelFormat.xlYYYYMMDD,
-                                               enmExpExcelFormat.xlYYMMDD
+                                        Case enmExpExcelFormat.xlYmd,
+                                               enmExpExcelFormat.xlYm
                                             xlSheet.Cells(xlCounter, FldNo + 1).Value = Com06.Com06_DayFmt(strWrite)
 
                                         Case enmExpExcelFormat.xl99ToDD

@@ -1,8 +1,8 @@
-Imports AppCommon
+Imports MiteRio.FK01
 Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.Model
 Imports FarPoint.Win.Spread.CellType
-Imports DateFormatter
+Imports MiteRio.Com06
 Imports MiteRio.MDL_LS01_Main
 Imports MiteRio.SpdComm
 Imports MiteRio.CellDefinitions

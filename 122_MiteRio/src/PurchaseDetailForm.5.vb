@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports FarPoint.Win.Spread
 Imports System.Text
-Imports MiteRio.AppCommon
+Imports MiteRio.FK01
 
 ''' <summary>
 ''' 発注明細表

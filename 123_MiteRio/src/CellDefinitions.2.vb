@@ -1,4 +1,4 @@
-Imports MiteRio.AppSettings
+Imports MiteRio.FK01
 Imports MiteRio.MDL_LS03_Main
 
 Partial Module CellDefinitions

@@ -2,8 +2,8 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Text
-Imports MiteRio.AppSettings
-Imports AppDefinitions
+Imports MiteRio.FK01
+Imports MiteRio.FKDef
 
 Partial Module CellDefinitions
 

@@ -36,14 +36,14 @@ Partial Public Class PurchaseDetailForm
 
         Dim strMsg As String = ""
 
-        Dim MdlFRM_FK12_002 As ConditionSelectForm = Nothing
+        Dim MdlFRM_FK12_002 As FRM_FK12_002 = Nothing
 
         Try
 
             'ドロップダウンさせない
             e.Cancel = True
 
-            MdlFRM_FK12_002 = New ConditionSelectForm(cboJoken.Text, m_defaultJoken)
+            MdlFRM_FK12_002 = New FRM_FK12_002(cboJoken.Text, m_defaultJoken)
 
             '共通選択画面を開く
             If MdlFRM_FK12_002.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -268,8 +268,8 @@ Partial Public Class PurchaseDetailForm
                             strWork = Replace(CType(Row.Item(xColName), String), vbCrLf, " ")
                             '日付や99を日付型にする
                             Select Case gusrFK12_ColSelect(iCol).XlsDataType
-                                Case enmExpExcelFormat.xlyymmdd, _
-                                     enmExpExcelFormat.xlyyyymmdd
+                                Case enmExpExcelFormat.xlYm, _
+                                     enmExpExcelFormat.xlYmd
                                     xlssheet.Cells(xRow, iCol + 1).Value = Com06_DayFmt(strWork)
                                 Case enmExpExcelFormat.xl99ToDD
                                     '詰める必要性は無い。

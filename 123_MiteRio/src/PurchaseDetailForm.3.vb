@@ -6,7 +6,7 @@ Imports FarPoint.Win.Spread
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win.Spread.Model
 
-Imports MiteRio.AppSettings
+Imports MiteRio.FK01
 
 Imports GrapeCity.Win
 Imports GrapeCity.Win.Editors
@@ -694,7 +694,7 @@ Partial Public Class PurchaseDetailForm
 
             ' When the sum line is on, the last LineCount rows, written by the level 0 call, stay
             ' frozen while scrolling.
-            If m_Joken.GokeiOn(enmLineKbnGokei.Sum) Then
+            If m_Joken.GokeiOn(0) Then
                 _reportSheet.FrozenTrailingRowCount = m_Joken.LineCount
             Else
                 _reportSheet.FrozenTrailingRowCount = 0

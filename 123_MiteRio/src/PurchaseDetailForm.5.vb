@@ -232,7 +232,7 @@ Partial Public Class PurchaseDetailForm
         Dim stat As Integer
 
         Dim ds As DataSet = Nothing
-        Dim frm As ExportOptionsForm = Nothing
+        Dim frm As FRM_FK12_001 = Nothing
 
         Try
             stat = FncErrCheck()
@@ -243,7 +243,7 @@ Partial Public Class PurchaseDetailForm
             SubSetExportCol_Edit()
             SubSetExportCol_Pivt()
 
-            frm = New ExportOptionsForm("LS03", "仕入明細表")
+            frm = New FRM_FK12_001("LS03", "仕入明細表")
 
             ' F9 is marked in use while the dialog is open; Finally always sets it back to usable.
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.InUse)

@@ -319,8 +319,8 @@ Partial Public Class PurchaseDetailForm
                     End Select
 
                     'Cell幅をでかくしてもセル内が複数行なっていないため設定を行う
-                    If (excelCell.Position.Y = 1 AndAlso excelCell.Position.X = m_Joken.Hyoji_1.Count - 1) OrElse
-                        (excelCell.Position.Y = 2 AndAlso excelCell.Position.X = m_Joken.Hyoji_2.Count - 1) Then
+                    If (excelCell.Position.Y = 1 AndAlso excelCell.Position.X = m_Joken.Display1Cells.Count - 1) OrElse
+                        (excelCell.Position.Y = 2 AndAlso excelCell.Position.X = m_Joken.Display2Cells.Count - 1) Then
                         ' The last cell of each display line wraps its text.
                         .Cell("**項目", startX, startY).Attr.WrapText = True
                     End If
@@ -474,7 +474,7 @@ Partial Public Class PurchaseDetailForm
                 ' full-width space per level, so level 0 has none and level 3 has three.
                 .Cell("B" & strTargetRow & ":" & "D" & strTargetRow).Attr.MergeCells = True
                 '合計行を太字にする
-                .Pos(1, strTargetRow - 1, m_Joken.Hyoji_1.Count + 1, strTargetRow - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
+                .Pos(1, strTargetRow - 1, m_Joken.Display1Cells.Count + 1, strTargetRow - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
 
                 'セル罫線実装(最終状態に罫線位置を確定しておく)
                 If PrintRowHyo_Keisen() < 0 Then
@@ -517,7 +517,7 @@ Partial Public Class PurchaseDetailForm
                 ' block just written. Callers must keep this call ahead of the m_xlsOutRowCount
                 ' increment.
                 Dim intOutStartY As Integer = m_Joken.DataStartLine + m_xlsOutRowCount - 1
-                Dim intOutEndX As Integer = intOutStartX + m_Joken.Hyoji_1.Count - 1
+                Dim intOutEndX As Integer = intOutStartX + m_Joken.Display1Cells.Count - 1
                 Dim intOutEndY As Integer
                 ' LineCount 2 boxes two rows; any other value boxes a single row.
                 If m_Joken.LineCount = 2 Then       '明細一行3行だと2

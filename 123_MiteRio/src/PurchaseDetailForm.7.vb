@@ -4,7 +4,7 @@ Imports GrapeCity.Win
 Imports GrapeCity.Win.Editors
 Imports GrapeCity.Framework
 
-Imports MiteRio.AppSettings
+Imports MiteRio.FK01
 Imports MiteRio.MDL_LS03_Main
 Imports MiteRio.CellDefinitions
 Imports MiteRio.MDL_LS03_XLS

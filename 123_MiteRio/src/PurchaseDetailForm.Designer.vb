@@ -184,7 +184,7 @@ Partial Class PurchaseDetailForm
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
-        Me.txtHinCdTo.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtHinCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdTo.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdTo.TabIndex = 5
@@ -212,7 +212,7 @@ Partial Class PurchaseDetailForm
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
-        Me.txtHinCdFr.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdFr.TabIndex = 4
@@ -250,7 +250,7 @@ Partial Class PurchaseDetailForm
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtSirskCd.TabIndex = 3
@@ -803,7 +803,7 @@ Partial Class PurchaseDetailForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 7

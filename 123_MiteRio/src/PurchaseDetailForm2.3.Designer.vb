@@ -65,7 +65,7 @@ Partial Class PurchaseDetailForm2
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtSirskCd.TabIndex = 7
@@ -111,7 +111,7 @@ Partial Class PurchaseDetailForm2
         Me.txtChokusoCd.orgNeedKeyDownSansyo = True
         Me.txtChokusoCd.orgNeedValidCheck = True
         Me.txtChokusoCd.orgNeedZaikoYou = False
-        Me.txtChokusoCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtChokusoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtChokusoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Chokuso
         Me.txtChokusoCd.Size = New System.Drawing.Size(126, 19)
         Me.txtChokusoCd.TabIndex = 11
@@ -148,7 +148,7 @@ Partial Class PurchaseDetailForm2
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
-        Me.txtBukaCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtBukaCd.TabIndex = 5
@@ -176,7 +176,7 @@ Partial Class PurchaseDetailForm2
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTikuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTikuCd.TabIndex = 20
@@ -204,7 +204,7 @@ Partial Class PurchaseDetailForm2
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 6

@@ -336,7 +336,7 @@ Partial Public Class PurchaseDetailForm2
         Dim SLErrMsg As String = ""
         Dim ctlTextBox As Ctl_GcColorText
         Dim intRtn As Integer
-        Dim lstItems As List(Of FK03Htu.gtypFK03Htu)
+        Dim lstItems As List(Of HtuLookup.HtuRecord)
 
         Try
             ctlTextBox = DirectCast(sender, Ctl_GcColorText)
@@ -345,17 +345,17 @@ Partial Public Class PurchaseDetailForm2
                 Exit Sub
             End If
 
-            lstItems = New List(Of FK03Htu.gtypFK03Htu)
+            lstItems = New List(Of HtuLookup.HtuRecord)
             Select Case e.KeyCode
                 Case System.Windows.Forms.Keys.Space, System.Windows.Forms.Keys.F4
                     e.Handled = True
 
-                    intRtn = FK03Htu.ShowSansyo(Me,
+                    intRtn = HtuLookup.ShowSansyo(Me,
                                                 lstItems,
-                                                FK03Htu.genmFK03InitialCond_NyuukaFl.Any,
+                                                HtuLookup.genmFK03InitialCond_NyuukaFl.Any,
                                                 False,
                                                 False,
-                                                FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse)
+                                                HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse)
 
                     If intRtn = 0 Then
                         ctlTextBox.Text = lstItems(0).HTU_NO

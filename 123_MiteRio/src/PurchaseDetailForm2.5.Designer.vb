@@ -49,7 +49,7 @@ Partial Class PurchaseDetailForm2
         Me.SupplierGroupCodeBox5.orgNeedKeyDownSansyo = True
         Me.SupplierGroupCodeBox5.orgNeedValidCheck = True
         Me.SupplierGroupCodeBox5.orgNeedZaikoYou = False
-        Me.SupplierGroupCodeBox5.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.SupplierGroupCodeBox5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.SupplierGroupCodeBox5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr5
         Me.SupplierGroupCodeBox5.Size = New System.Drawing.Size(55, 19)
         Me.SupplierGroupCodeBox5.TabIndex = 9
@@ -77,7 +77,7 @@ Partial Class PurchaseDetailForm2
         Me.SupplierGroupCodeBox4.orgNeedKeyDownSansyo = True
         Me.SupplierGroupCodeBox4.orgNeedValidCheck = True
         Me.SupplierGroupCodeBox4.orgNeedZaikoYou = False
-        Me.SupplierGroupCodeBox4.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.SupplierGroupCodeBox4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.SupplierGroupCodeBox4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr4
         Me.SupplierGroupCodeBox4.Size = New System.Drawing.Size(55, 19)
         Me.SupplierGroupCodeBox4.TabIndex = 8
@@ -105,7 +105,7 @@ Partial Class PurchaseDetailForm2
         Me.SupplierGroupCodeBox3.orgNeedKeyDownSansyo = True
         Me.SupplierGroupCodeBox3.orgNeedValidCheck = True
         Me.SupplierGroupCodeBox3.orgNeedZaikoYou = False
-        Me.SupplierGroupCodeBox3.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.SupplierGroupCodeBox3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.SupplierGroupCodeBox3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr3
         Me.SupplierGroupCodeBox3.Size = New System.Drawing.Size(55, 19)
         Me.SupplierGroupCodeBox3.TabIndex = 7
@@ -133,7 +133,7 @@ Partial Class PurchaseDetailForm2
         Me.SupplierGroupCodeBox2.orgNeedKeyDownSansyo = True
         Me.SupplierGroupCodeBox2.orgNeedValidCheck = True
         Me.SupplierGroupCodeBox2.orgNeedZaikoYou = False
-        Me.SupplierGroupCodeBox2.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.SupplierGroupCodeBox2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.SupplierGroupCodeBox2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr2
         Me.SupplierGroupCodeBox2.Size = New System.Drawing.Size(55, 19)
         Me.SupplierGroupCodeBox2.TabIndex = 6
@@ -161,7 +161,7 @@ Partial Class PurchaseDetailForm2
         Me.SupplierGroupCodeBox1.orgNeedKeyDownSansyo = True
         Me.SupplierGroupCodeBox1.orgNeedValidCheck = True
         Me.SupplierGroupCodeBox1.orgNeedZaikoYou = False
-        Me.SupplierGroupCodeBox1.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.SupplierGroupCodeBox1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.SupplierGroupCodeBox1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr1
         Me.SupplierGroupCodeBox1.Size = New System.Drawing.Size(55, 19)
         Me.SupplierGroupCodeBox1.TabIndex = 5
@@ -198,7 +198,7 @@ Partial Class PurchaseDetailForm2
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 21
@@ -259,7 +259,7 @@ Partial Class PurchaseDetailForm2
         Me.txtSirBukaCd.orgNeedKeyDownSansyo = True
         Me.txtSirBukaCd.orgNeedValidCheck = True
         Me.txtSirBukaCd.orgNeedZaikoYou = False
-        Me.txtSirBukaCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtSirBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtSirBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtSirBukaCd.TabIndex = 12
@@ -296,7 +296,7 @@ Partial Class PurchaseDetailForm2
         Me.txtSirTanCd.orgNeedKeyDownSansyo = True
         Me.txtSirTanCd.orgNeedValidCheck = True
         Me.txtSirTanCd.orgNeedZaikoYou = False
-        Me.txtSirTanCd.orgSiyoFlg = ItemMasterCodes.UsageClassification.SiyoAll
+        Me.txtSirTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtSirTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtSirTanCd.TabIndex = 13

@@ -27,13 +27,13 @@ Partial Public Class PurchaseDetailForm2
     ''' <remarks></remarks>
     Private Sub cboJoken_DropDownOpening(sender As Object, e As DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Dim strMsg As String = ""
-        Dim frmFK12_002 As ConditionSelectForm = Nothing
+        Dim frmFK12_002 As FRM_FK12_002 = Nothing
         Try
             '// 標準ドロップダウンボックスを表示しないようにキャンセルする
             e.Cancel = True
 
             '// 条件名称選択フォームを表示
-            frmFK12_002 = New ConditionSelectForm(Me.cboJoken.Text, MDL_LS03_Main.m_defaultJoken)
+            frmFK12_002 = New FRM_FK12_002(Me.cboJoken.Text, MDL_LS03_Main.m_defaultJoken)
             ' The chosen name is applied only on OK. A form shown modally is not disposed when it
             ' closes, so Finally disposes it.
             If frmFK12_002.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then

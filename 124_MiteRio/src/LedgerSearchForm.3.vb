@@ -1,8 +1,8 @@
 Option Explicit On
 
-Imports CommonFileChecks
+Imports MiteRio.Com05
 Imports GrapeCity.Win.Editors
-Imports AppContext
+Imports MiteRio.FK01
 
 Partial Public Class LedgerSearchForm
     Inherits System.Windows.Forms.Form

@@ -93,7 +93,7 @@ Partial Public Class PaymentDetailForm
             SetSortCombo(cboKey1, cboKey2, cboKey3)
 
             '事業
-            FK04.FK04_SetCombo_Jigyou(True, ErrMsg, businessCombo)
+            FK04.FK04_SetCombo_Jigyou(True, ErrMsg, cboJigyou)
 
             '初期条件
             '   1.支払先別支払明細表
@@ -119,7 +119,7 @@ Partial Public Class PaymentDetailForm
             '終了日付=今月末
             txtDenYmdTo.Text = Com06_99toDD(Date.Now.ToString("yyyyMM", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
-            payeeCodeBox.Text = m_Joken.SihskCd
+            txtSihskCd.Text = m_Joken.SihskCd
             ' Calls the Validated handler directly so the loaded payee code is processed as if the
             ' user had left the box.
             txtSihskCd_Validated(Nothing, Nothing)
@@ -317,14 +317,14 @@ Partial Public Class PaymentDetailForm
 
             ' Copies the on-screen values into m_Joken so the dialog opens with what the user
             ' currently sees.
-            With (m_Joken)
+            With m_Joken
                 .Key(1) = cboKey1.SelectedItem.Tag
                 .Key(2) = cboKey2.SelectedItem.Tag
                 .Key(3) = cboKey3.SelectedItem.Tag
 
-                .SihskCd = payeeCodeBox.Text
+                .SihskCd = txtSihskCd.Text
 
-                .JigyouCd = businessCombo.SelectedItem.Tag
+                .JigyouCd = cboJigyou.SelectedItem.Tag
             End With
 
             frmCom = New LedgerSearchForm(cboJoken.SelectedItem.Text)  '抽出条件用共通Form

@@ -59,11 +59,8 @@ Partial Public Class PaymentDetailForm
     Friend WithEvents XlsxReport1 As AdvanceSoftware.VBReport.CellReport
     Friend WithEvents GcShortcut1 As GrapeCity.Win.Editors.GcShortcut
     Friend WithEvents Label9 As System.Windows.Forms.Label
-    Friend WithEvents payeeCodeBox As Ctl_GcCdBox
-    Friend WithEvents payeeNameLabel As System.Windows.Forms.Label
     Friend WithEvents cboJoken As Ctl_GcColorCombo
     Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents businessCombo As Ctl_GcColorCombo
 
 #Region "定数"
     '   Excel専用

@@ -459,7 +459,7 @@ Module PaymentDetailModule
                     defRec.KeyNm_FieldNm = "DEN_NO"
 				Case "国内/海外"
                     defRec.KeyCd_SQL = "SK.GAIKOKU_FL"
-                    defRec.KeyNm_SQL = "(CASE SK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
+                    defRec.KeyNm_SQL = "(CASE SK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Soto) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
                     defRec.Sort_SQL = "SK.GAIKOKU_FL"
                     defRec.KeyCd_FieldNm = "GAIKOKU_FL"
                     defRec.KeyNm_FieldNm = "GAIKOKU_FL_NM"
@@ -581,10 +581,10 @@ Module PaymentDetailModule
             Else
                 '* どちらかがNOの場合
                 If .GaikokuFl_Uti Then
-                    sb.AppendLine("SK.GAIKOKU_FL = " & CInt(FKDef.genmGaikokuFl.Kokunai) & " AND ")
+                    sb.AppendLine("SK.GAIKOKU_FL = " & CInt(FKDef.genmGaikokuFl.Uti) & " AND ")
                 Else
                     If .GaikokuFl_Soto Then
-                        sb.AppendLine("SK.GAIKOKU_FL = " & CInt(FKDef.genmGaikokuFl.Kaigai) & " AND ")
+                        sb.AppendLine("SK.GAIKOKU_FL = " & CInt(FKDef.genmGaikokuFl.Soto) & " AND ")
                     End If
                 End If
             End If
@@ -803,7 +803,7 @@ Module PaymentDetailModule
                         CDSql = "RIGHT('         ' + CAST(H.DEN_NO AS varchar), 9)"
                         NMSql = ""
                     Case "国内/海外"
-                        CDSql = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END)"
+                        CDSql = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Soto) & " THEN '海外' ELSE '国内' END)"
                         NMSql = ""
                     Case "通貨"
                         CDSql = "H.TUKA_CD"
@@ -966,7 +966,7 @@ Module PaymentDetailModule
 				Exit Function
 			End If
 
-			If intRtn = enmYorN.Yes_ Then
+			If intRtn = Com01Def.Com01Err.Inv Then
 				'開放済の為、新しい条件番号を取得する
 				intRtn = GetNewJokenNo(intJokenKei, PO_ErrMsg)
 				If intRtn < 0 Then
@@ -1355,7 +1355,7 @@ Module PaymentDetailModule
 			If intRtn < 0 Then
 				Exit Function
 			End If
-			If intRtn = enmYorN.Yes_ Then
+			If intRtn = Com01Def.Com01Err.Inv Then
 				PO_ErrMsg = "指定した条件は削除されています"
 				Exit Function
 			End If
@@ -1369,10 +1369,10 @@ Module PaymentDetailModule
 			If intRtn < 0 Then
 				Exit Function
 			End If
-			If intRtn = enmYorN.Yes_ Then
+			If intRtn = Com01Def.Com01Err.Inv Then
 				'* データ無し
 				m_Joken.Initialize()
-				SetUserJoken = enmYorN.Yes_
+				SetUserJoken = Com01Def.Com01Err.Inv
 				Exit Function
 			End If
 
@@ -1719,8 +1719,8 @@ Module PaymentDetailModule
                 RET.cellWidth = 70
             Case "支払伝区"
                 RET.fieldNm = "SHADEN_SYU_FL"
-                RET.fieldSQL = "(CASE H.SHADEN_SYU_FL WHEN " & CStr(FKDef.genmShadenSyuFl.ZenBarai) & " THEN '前払' "
-                RET.fieldSQL &= "WHEN " & CStr(FKDef.genmShadenSyuFl.Furiage) & " THEN '振替' ELSE '通常' END) AS SHADEN_SYU_FL"
+                RET.fieldSQL = "(CASE H.SHADEN_SYU_FL WHEN " & CStr(FKDef.genmNyuShaDenSyuFl.Maeuke) & " THEN '前払' "
+                RET.fieldSQL &= "WHEN " & CStr(FKDef.genmNyuShaDenSyuFl.MaeFuri) & " THEN '振替' ELSE '通常' END) AS SHADEN_SYU_FL"
                 RET.cellWidth = 54
             Case "支払日"
                 RET.fieldNm = "DEN_YMD"
@@ -1852,13 +1852,13 @@ Module PaymentDetailModule
             Case "FB口座種別"
                 RET.fieldNm = "FB_KOZA_SYU"
                 RET.fieldSQL = "(CASE WHEN ISNULL(SK.FB_KOZA_NO, '')='' THEN '' ELSE "
-                RET.fieldSQL &= " (CASE WHEN ISNULL(SK.FB_KOZA_SYU, " & CStr(FKDef.genmFBKozaSyu.Futuu) & ")=" & CStr(FKDef.genmFBKozaSyu.Toza) & " THEN '当座' "
+                RET.fieldSQL &= " (CASE WHEN ISNULL(SK.FB_KOZA_SYU, " & CStr(FKDef.genmKozaSyu.Futu) & ")=" & CStr(FKDef.genmKozaSyu.Toza) & " THEN '当座' "
                 RET.fieldSQL &= " ELSE '普通' END) END) AS FB_KOZA_SYU"
                 RET.cellWidth = 90
             Case "自社口座関係"
                 RET.fieldNm = "FB_TAKO_FL"
-                RET.fieldSQL = "(CASE WHEN (SK.FB_TAKO_FL = " & CStr(FKDef.genmFBTakoFl.Dougyou) & ") THEN '同行同店'"
-                RET.fieldSQL &= " WHEN (SK.FB_TAKO_FL = " & CStr(FKDef.genmFBTakoFl.Doutyuu) & ") THEN '同行他店' "
+                RET.fieldSQL = "(CASE WHEN (SK.FB_TAKO_FL = " & CStr(FKDef.genmFbTakoFl.DokoDoten) & ") THEN '同行同店'"
+                RET.fieldSQL &= " WHEN (SK.FB_TAKO_FL = " & CStr(FKDef.genmFbTakoFl.DokoTaten) & ") THEN '同行他店' "
                 RET.fieldSQL &= " ELSE '他行' END) AS FB_TAKO_FL"
                 RET.cellWidth = 110
             Case "通貨"
@@ -1876,7 +1876,7 @@ Module PaymentDetailModule
                 RET.cellWidth = 150
             Case "国内/海外"
                 RET.fieldNm = "GAIKOKU_FL_NM"
-                RET.fieldSQL = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Kaigai) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
+                RET.fieldSQL = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Soto) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
                 RET.cellWidth = 90
 
             Case "FB作成区分"

@@ -1,6 +1,6 @@
 Imports System.Text
 Imports MiteRio.FK01
-Imports RoundingUtil
+Imports MiteRio.Com07
 Imports MiteRio.CriteriaModule
 Imports MiteRio.MDL_LU41_Main
 

@@ -389,7 +389,7 @@ Public Module HtuLookup
                 If iTarget <> 0 Then
                     ' Only log rows with this LOG_FL value are read. Other log kinds never appear
                     ' in the result.
-                    sb.AppendLine(" HH.LOG_FL = " & FKDef.genmLogKbn.FK_Htu01_Koushin & " AND ")
+                    sb.AppendLine(" HH.LOG_FL = " & FKDef.genmLogKbn.Update & " AND ")
                 End If
 
                 If m_JokenFk03Htu.IsNeedBdJoin Then
@@ -503,10 +503,10 @@ Public Module HtuLookup
                             '未入荷でのSQL条件
                             sb.AppendLine(" HB.DENKU_CD <> '090' AND ")
                             sb.AppendLine(" HB.DENKU_CD <> '091' AND ")
-                            sb.AppendLine(" HB.NYUUKA_FL <> " & genmNyuukaFl.Nyuuka & " AND ")
+                            sb.AppendLine(" HB.NYUUKA_FL <> " & genmNyuukaFl.All & " AND ")
                         Case m_JokenFk03Htu.NYUUKA_FL_all
                             '入荷でのSQL条件
-                            sb.AppendLine(" HB.NYUUKA_FL = " & genmNyuukaFl.Nyuuka & " AND ")
+                            sb.AppendLine(" HB.NYUUKA_FL = " & genmNyuukaFl.All & " AND ")
                     End Select
                 End If
 
@@ -882,7 +882,7 @@ Public Module HtuLookup
             GENKAKE_FL = FKDef.genmGenKakeFl.Kake
             TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto
             MEMO = ""
-            LOG_FL = FKDef.genmLogKbn.Worning
+            LOG_FL = FKDef.genmLogKbn.Cur
 
         End Sub
     End Structure

@@ -1,7 +1,7 @@
 Imports System.Text
 
-Imports CommonDefinitions
-Imports SlipDefinitions
+Imports MiteRio.Com01Def
+Imports MiteRio.FKDef
 
 ''' <summary>
 ''' Shared helpers for the LU42 summary screen. Most builders and the totals structure read m_joken,

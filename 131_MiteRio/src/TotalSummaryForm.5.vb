@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
-Imports MiteRio.AppHelper
-Imports SlipDefinitions
+Imports MiteRio.FK01
+Imports MiteRio.FKDef
 Imports GrapeCity.Win.Editors
 Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.Win

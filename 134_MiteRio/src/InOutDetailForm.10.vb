@@ -31,13 +31,13 @@ Partial Public Class InOutDetailForm
 
     Private Sub cboJoken_DropDownOpening(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Dim WW_ERRMES As String = ""
-        Dim prmFRM_JOKEN As JokenSelectForm = Nothing
+        Dim prmFRM_JOKEN As FRM_FK12_002 = Nothing
         Try
             ' Cancelling stops the combo's own drop-down list from opening, so the picker dialog
             ' below takes its place.
             e.Cancel = True
 
-            prmFRM_JOKEN = New JokenSelectForm(cboJoken.Text, MDL_LZ01_Main.m_defaultJoken)
+            prmFRM_JOKEN = New FRM_FK12_002(cboJoken.Text, MDL_LZ01_Main.m_defaultJoken)
 
             If prmFRM_JOKEN.ShowDialog(Me) = DialogResult.OK Then
                 ' Column widths are saved before the rows are cleared, and only while the grid is

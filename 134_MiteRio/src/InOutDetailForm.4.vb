@@ -52,7 +52,7 @@ Partial Public Class InOutDetailForm
                 XX = st + cdf.Position.Y
 
                 Select Case cdf.cellType
-                    Case enmCellType.Txt
+                    Case enmCellType.LeftTxt
                     Case enmCellType.RightTxt
                         _reportSheet.Cells(XX, YY).StyleName = C_STYLENAME_TEXT_RIGHT
                     Case enmCellType.CenterTxt

@@ -154,8 +154,8 @@ Partial Public Class InOutDetailForm
                             .Cell("**項目", intCellX, intCellY).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Right
                             .Cell("**項目", intCellX, intCellY).Attr.Format = gstrFmtSurSyosuDisp
                     End Select
-                    If (cllDef.Position.Y = 1 AndAlso cllDef.Position.X = m_Joken.Hyoji_1.Count - 1) OrElse _
-                       (cllDef.Position.Y = 2 AndAlso cllDef.Position.X = m_Joken.Hyoji_2.Count - 1) Then
+                    If (cllDef.Position.Y = 1 AndAlso cllDef.Position.X = m_Joken.FirstRowCells.Count - 1) OrElse _
+                       (cllDef.Position.Y = 2 AndAlso cllDef.Position.X = m_Joken.SecondRowCells.Count - 1) Then
                         .Cell("**項目", intCellX, intCellY).Attr.WrapText = True
                     End If
                     'データ表示
@@ -334,8 +334,8 @@ PrintRowHyo_Meisai_Exit:
                 .Cell("B" & i & ":D" & i).Attr.MergeCells = True
                 .Cell("B" & i & ":D" & i).Attr.HorizontalAlignment = AdvanceSoftware.VBReport.HorizontalAlignment.Left
                 ' Pos takes zero-based rows, so i - 1 is the same row as "B" & i. The bold range
-                ' covers columns 1 to Hyoji_1.Count + 1.
-                .Pos(1, i - 1, m_Joken.Hyoji_1.Count + 1, i - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
+                ' covers columns 1 to FirstRowCells.Count + 1.
+                .Pos(1, i - 1, m_Joken.FirstRowCells.Count + 1, i - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
 
 
                 ' On failure PO_ErrMsg stays empty and the result stays -255, because the border
@@ -381,7 +381,7 @@ PrintRowHyo_Meisai_Exit:
 
                 '20/04/28 グリッド出力とXLSXで開始行と終了が1つずつ合わせていたのを着調整
                 intLineArea = CInt(m_Joken.DataStartLine) + m_xlsOutRowCount - 1
-                intColEnd = intColStart + m_Joken.Hyoji_1.Count - 1
+                intColEnd = intColStart + m_Joken.FirstRowCells.Count - 1
 
                 ' Only a LineCount of 2 gives a block of two rows; any other value is bordered as
                 ' a single row.

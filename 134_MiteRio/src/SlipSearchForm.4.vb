@@ -314,7 +314,7 @@ Partial Public Class SlipSearchForm
         objSel = New WarehouseSlipLookup.WarehouseSlipRow
 
         Try
-            WarehouseSlipLookup.m_SansyoInfo.SelLst.Clear()
+            WarehouseSlipLookup.m_SansyoInfo.SelectedList.Clear()
             If m_InitialCond.CanMultiSelect Then
                 ' Grid rows map one-to-one to m_ds.Tables(0) rows from index 0, as filled in
                 ' bgwKnsk_RunWorkerCompleted, so grid row numbers index the table directly.
@@ -324,7 +324,7 @@ Partial Public Class SlipSearchForm
                 For Each sel_range As FarPoint.Win.Spread.Model.CellRange In Me.spd1_Main.GetSelections
                     For ii As Integer = sel_range.Row To sel_range.Row + sel_range.RowCount - 1
                         WarehouseSlipLookup.SetToStruct(m_ds.Tables(0).Rows(ii), objSel)
-                        WarehouseSlipLookup.m_SansyoInfo.SelLst.Add(objSel)
+                        WarehouseSlipLookup.m_SansyoInfo.SelectedList.Add(objSel)
                     Next
                 Next
             Else
@@ -332,9 +332,9 @@ Partial Public Class SlipSearchForm
                     Exit Try
                 End If
                 WarehouseSlipLookup.SetToStruct(m_ds.Tables(0).Rows(Me.spd1_Main.ActiveRowIndex), objSel)
-                WarehouseSlipLookup.m_SansyoInfo.SelLst.Add(objSel)
+                WarehouseSlipLookup.m_SansyoInfo.SelectedList.Add(objSel)
             End If
-            If WarehouseSlipLookup.m_SansyoInfo.SelLst.Count > 0 Then
+            If WarehouseSlipLookup.m_SansyoInfo.SelectedList.Count > 0 Then
                 WarehouseSlipLookup.m_SansyoInfo.IsSelected = True
                 Me.Close()
             End If

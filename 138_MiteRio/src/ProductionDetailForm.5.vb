@@ -1,5 +1,5 @@
 Imports System.Text
-Imports AppSettings
+Imports MiteRio.FK01
 
 Partial Public Class ProductionDetailForm
 

@@ -1,5 +1,5 @@
-Imports MiteRio.SettlementDefinitions
-Imports MiteRio.MasterDefs
+Imports MiteRio.FKDef
+Imports MiteRio.MstDef
 
 Partial Public Class CustomerEntryForm
     Inherits FRM_COM01_001

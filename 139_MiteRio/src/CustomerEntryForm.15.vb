@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports MiteRio.MasterDefs
+Imports MiteRio.MstDef
 Imports MiteRio.MDL_M32_Main
 Imports GrapeCity.Win.Editors
 Imports GrapeCity.Win.Editors.Fields

@@ -118,7 +118,7 @@ Public Class FRM_M64_002
     ''' </summary>
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
         Dim strErrMsg As String = ""
-        Dim frmFk09_001 As FRM_FK09_001 = Nothing
+        Dim frmFk09_001 As MasterOutputForm = Nothing
 
         Try
             '一覧表テンプレートファイルの存在チェック-------------------------
@@ -133,11 +133,11 @@ Public Class FRM_M64_002
             If DirectCast(sender, Control).Name = "btnExcel" Then
                 'ボタンがエクセルボタンなら
                 '一覧項目画面クラスを作成
-                frmFk09_001 = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "支払先残高登録")
+                frmFk09_001 = New MasterOutputForm(MstDef.defMstOutListType.Excel, "支払先残高登録")
             Else
                 'ボタンがテキストボタンなら
                 '一覧項目画面クラスを作成
-                frmFk09_001 = New FRM_FK09_001(MstDef.defMstOutListType.Text, "支払先残高登録")
+                frmFk09_001 = New MasterOutputForm(MstDef.defMstOutListType.Text, "支払先残高登録")
             End If
             '----------------------------------------------------------------
 
@@ -181,7 +181,7 @@ Public Class FRM_M64_002
                 FK01_WriteOpeLog("エクセル", "支払先コード: " & txtSirskCdFrom.Text & " ～ " &
                                                              txtSirskCdTo.Text)
                 If MakeTxt(frmFk09_001.m_SelCol, frmFk09_001.m_FileName, frmFk09_001.m_ColTitle,
-                           frmFk09_001.m_Kugiri, frmFk09_001.m_Kakomi, strErrMsg) < 0 Then
+                           frmFk09_001.Delimiter, frmFk09_001.m_Kakomi, strErrMsg) < 0 Then
                     Exit Try
                 End If
 
@@ -335,15 +335,15 @@ Public Class FRM_M64_002
             'データ取得--------------------------
             dsData = New DataSet
 
-            ' When checked, only suppliers that are not currently payees are fetched (Sinki);
-            ' otherwise the Normal set is fetched.
+            ' When checked, only suppliers that are not currently payees are fetched (OnlySirsk);
+            ' otherwise the OnlySihsk set is fetched.
             If Not chkSirskNomi.Checked Then    '②以外（通常）
                 m_clsSirsk.GetSihskZan(txtSirskCdFrom.Text, txtSirskCdTo.Text, _
-                                        CLS_M42_Sirsk.enmSirskType.Normal, _
+                                        CLS_M42_Sirsk.enmSirskType.OnlySihsk, _
                                         dsData, "", PO_ErrMsg)
             Else    '現在支払先ではない仕入先の残高のみ表示
                 m_clsSirsk.GetSihskZan(txtSirskCdFrom.Text, txtSirskCdTo.Text, _
-                                        CLS_M42_Sirsk.enmSirskType.Sinki, _
+                                        CLS_M42_Sirsk.enmSirskType.OnlySirsk, _
                                         dsData, "", PO_ErrMsg)
             End If
 
@@ -507,11 +507,11 @@ Public Class FRM_M64_002
             Select Case True
                 Case Not chkSirskNomi.Checked    '②以外（通常）
                     retData = m_clsSirsk.GetSihskZan(txtSirskCdFrom.Text, txtSirskCdTo.Text, _
-                                           CLS_M42_Sirsk.enmSirskType.Normal, _
+                                           CLS_M42_Sirsk.enmSirskType.OnlySihsk, _
                                            dsData, "", PO_ErrMsg)
                 Case Else    '現在支払先ではない仕入先の残高のみ表示
                     retData = m_clsSirsk.GetSihskZan(txtSirskCdFrom.Text, txtSirskCdTo.Text, _
-                                           CLS_M42_Sirsk.enmSirskType.Sinki, _
+                                           CLS_M42_Sirsk.enmSirskType.OnlySirsk, _
                                            dsData, "", PO_ErrMsg)
             End Select
             ' A negative result means the fetch failed and PO_ErrMsg is already set; a result of
