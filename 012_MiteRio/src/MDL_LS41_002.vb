@@ -296,11 +296,11 @@ Module MDL_LS41_002
                 lf_SqlSb.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
                 lf_SqlSb.AppendLine(" SB.DATA_NO = SH.DATA_NO AND SB.KAISYA_CD = '" & SqlText(gstrKaiCd) & "' ")
                 lf_SqlSb.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-                lf_SqlSb.AppendLine(" DN.ZEIDEN_FL <> " & CStr(Denpyo_Kbn.Azukari) & " AND ")
+                lf_SqlSb.AppendLine(" DN.ZEIDEN_FL <> " & CStr(FKDef.genmZeidenFl.ZeiLine) & " AND ")
                 lf_SqlSb.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = '" & SqlText(gstrKaiCd) & "' ")
                 lf_SqlSb.AppendLine(" INNER JOIN M42_SIRSK AS SK ON ")
                 If .SubJokenJuni.Jisya = JisyaSyuturyoku.Nasi Then
-                    lf_SqlSb.AppendLine(" SK.SIRSK_SYUBETU <> '" & CStr(SirskSyubetu.Jisya) & "' AND ")
+                    lf_SqlSb.AppendLine(" SK.SIRSK_SYUBETU <> '" & CStr(FKDef.genmSirskSyubetu.Jisya) & "' AND ")
                 End If
                 lf_SqlSb.AppendLine(" SK.SIRSK_CD = SH.SIRSK_CD AND SK.KAISYA_CD = '" & SqlText(gstrKaiCd) & "'")
                 ' HN is joined only when HinBnrCd1 is set, which is the only case where ##抜粋条件
@@ -311,7 +311,7 @@ Module MDL_LS41_002
                 End If
                 lf_SqlSb.AppendLine(" ##仕入データ追加結合テーブル")
                 lf_SqlSb.AppendLine("WHERE ")
-                lf_SqlSb.AppendLine(" SH.KEIJO_FL = " & CStr(KeijoFuyou_Kbn.Keijyou) & " AND ")
+                lf_SqlSb.AppendLine(" SH.KEIJO_FL = " & CStr(FKDef.genmKeijoFl.Sumi) & " AND ")
                 If i = 0 Then
                     lf_SqlSb.AppendLine(" (SH.DEN_YMD BETWEEN '" & SqlText(.KikanFr) & "' AND '" & SqlText(.KikanTo) & "') AND ")
                 Else
@@ -409,11 +409,11 @@ Module MDL_LS41_002
             lf_SqlSb.AppendLine(" INNER JOIN D32_SIR_BD AS SB ON ")
             lf_SqlSb.AppendLine(" SB.DATA_NO = SH.DATA_NO AND SB.KAISYA_CD = '" & SqlText(gstrKaiCd) & "' ")
             lf_SqlSb.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-            lf_SqlSb.AppendLine(" DN.ZEIDEN_FL <> " & CStr(Denpyo_Kbn.Azukari) & " AND ")
+            lf_SqlSb.AppendLine(" DN.ZEIDEN_FL <> " & CStr(FKDef.genmZeidenFl.ZeiLine) & " AND ")
             lf_SqlSb.AppendLine(" DN.DENKU_CD = SB.DENKU_CD AND DN.KAISYA_CD = '" & SqlText(gstrKaiCd) & "' ")
             lf_SqlSb.AppendLine(" INNER JOIN M42_SIRSK AS SK ON ")
             If .SubJokenJuni.Jisya = JisyaSyuturyoku.Nasi Then
-                lf_SqlSb.AppendLine(" SK.SIRSK_SYUBETU <> '" & CStr(SirskSyubetu.Jisya) & "' AND ")
+                lf_SqlSb.AppendLine(" SK.SIRSK_SYUBETU <> '" & CStr(FKDef.genmSirskSyubetu.Jisya) & "' AND ")
             End If
             lf_SqlSb.AppendLine(" SK.SIRSK_CD = SH.SIRSK_CD AND SK.KAISYA_CD = '" & SqlText(gstrKaiCd) & "' ")
             If m_Joken.HinBnrCd1 <> "" Then
@@ -423,7 +423,7 @@ Module MDL_LS41_002
 
             lf_SqlSb.AppendLine(" ##仕入データ追加結合テーブル")
             lf_SqlSb.AppendLine("WHERE ")
-            lf_SqlSb.AppendLine(" SH.KEIJO_FL = " & CStr(KeijoFuyou_Kbn.Keijyou) & " AND ")
+            lf_SqlSb.AppendLine(" SH.KEIJO_FL = " & CStr(FKDef.genmKeijoFl.Sumi) & " AND ")
             lf_SqlSb.AppendLine(" (SH.DEN_YMD BETWEEN '" & SqlText(.SubJokenJuni.KikanFr_Zen) & "' AND '" & SqlText(.SubJokenJuni.KikanTo_Zen) & "') AND ")
             If .SubJokenJuni.DenJigyouCd <> "" Then
                 lf_SqlSb.AppendLine(" SH.JIGYOU_CD = '" & SqlText(.SubJokenJuni.DenJigyouCd) & "' AND ")

@@ -163,7 +163,7 @@ Partial Public Class FRM_M54_001
 
 
             ''100722 選択モード、参照形式を変更
-            spdMeisai.SelectionBlockOptions = Spread.SelectionBlockOptions.None
+            spdMeisai.SelectionBlockOptions = FarPoint.Win.Spread.SelectionBlockOptions.None
             spdMeisai.ActiveSheet.ReferenceStyle = ReferenceStyle.R1C1
             With spdMeisai.ActiveSheet.Models.Selection
                 .SelectionPolicy = SelectionPolicy.Single

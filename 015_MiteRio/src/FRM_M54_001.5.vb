@@ -257,7 +257,7 @@ Partial Public Class FRM_M54_001
                 End If
 
                 'ここまでで「追加・更新・削除」のいずれかに設定されている
-                If typTokTnk.KousinSiji <> MstDef.defKousin.NoData Then
+                If typTokTnk.KousinSiji <> MstDef.defKousin.Skip Then
                     typTokTnk.TOKSK_CD = m_tokskCd
                     typTokTnk.HIN_CD = sprTmp.Cells(reg, 2).Text
                     typTokTnk.TANKA_FL = m_tankaFl

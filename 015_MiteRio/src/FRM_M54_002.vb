@@ -54,8 +54,8 @@ Public Class FRM_M54_002
             btnPrint.Visible = False
 
             'Excelの存在確認
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
-            ' Excel output is offered only when Excel is registered on this machine. The workbook
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
+            ' Excel output is offered only when the Excel class can be found. The workbook
             ' itself is written by EPPlus, and the file is opened once it has been saved.
             If m_ExcelType Is Nothing Then
                 btnExcel.Enabled = False
@@ -181,7 +181,7 @@ Public Class FRM_M54_002
 
         Dim strErrInfo As String = ""       'エラー情報
 
-        Dim myForm As FRM_FK09_001 = Nothing
+        Dim myForm As MasterOutputForm = Nothing
 
         Try
 
@@ -196,9 +196,9 @@ Public Class FRM_M54_002
 
             'ファイル指定の
             If DirectCast(sender, System.Windows.Forms.Control).Name = "btnExcel" Then
-                myForm = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "得意先別商品単価")
+                myForm = New MasterOutputForm(MstDef.defMstOutListType.Excel, "得意先別商品単価")
             Else
-                myForm = New FRM_FK09_001(MstDef.defMstOutListType.Text, "得意先別商品単価")
+                myForm = New MasterOutputForm(MstDef.defMstOutListType.Text, "得意先別商品単価")
             End If
 
             '出力項目定義呼び出し
@@ -237,7 +237,7 @@ Public Class FRM_M54_002
                 FK01.FK01_WriteOpeLog("テキスト", "得意先コード: " & txtTokskCd.Text)
 
                 'Text作成
-                If MakeTxt(myForm.m_SelCol, myForm.m_FileName, myForm.m_ColTitle, myForm.m_Kugiri, myForm.m_Kakomi, strErrInfo) < 0 Then
+                If MakeTxt(myForm.m_SelCol, myForm.m_FileName, myForm.m_ColTitle, myForm.Delimiter, myForm.m_Kakomi, strErrInfo) < 0 Then
                     ' A cancel also returns a negative value. Its message is then shown as a
                     ' warning by Finally.
                     Exit Sub
@@ -497,7 +497,7 @@ Public Class FRM_M54_002
                             If Not DT.Rows(iRow).IsNull(strField) Then
                                 ' Text values are trimmed and enclosed. Only a CR+LF pair becomes
                                 ' a space, so a lone CR or LF stays in the value.
-                                strWkList = strWkList & PI_Kakomi & Replace(Trim(DT.Rows(iRow).Item(strField)), vbNewLine, " ") & PI_Kakomi
+                                strWkList = strWkList & PI_Kakomi & Strings.Replace(Trim(DT.Rows(iRow).Item(strField)), vbNewLine, " ") & PI_Kakomi
                             Else
                                 strWkList = strWkList & PI_Kakomi & PI_Kakomi
                             End If
@@ -679,7 +679,7 @@ Public Class FRM_M54_002
                         End If
                     Else
                         If Not row.IsNull(strField) Then
-                            sheet.Cells(xlrow, xlIndex + 1).Value = Replace(CStr(row(strField)).Trim(), vbNewLine, " ")
+                            sheet.Cells(xlrow, xlIndex + 1).Value = Strings.Replace(CStr(row(strField)).Trim(), vbNewLine, " ")
                         Else
                             sheet.Cells(xlrow, xlIndex + 1).Value = ""
                         End If

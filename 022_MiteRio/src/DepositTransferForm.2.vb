@@ -241,7 +241,7 @@ Partial Public Class DepositTransferForm
         Try
             FK01_WriteOpeLog("終了", "")
 
-            ReceiptLookup.EndSansyo()     '入金伝票照会クラスアンロード
+            FK03Nyk.EndSansyo()     '入金伝票照会クラスアンロード
 
             '前回サイズを設定ファイルに保存
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
@@ -336,7 +336,7 @@ Partial Public Class DepositTransferForm
     ''' <remarks></remarks>
     Private Sub txtDenNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
                                     Handles txtDenNo.KeyDown
-        Dim colData As New List(Of ReceiptLookup.ReceiptRecord)
+        Dim colData As New List(Of FK03Nyk.ReceiptRecord)
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -350,7 +350,7 @@ Partial Public Class DepositTransferForm
                         ' lookup opens.
                         Call txtDenNo_Validating(sender, Nothing)
                         If Trim(Me.txtDenNo.Text) = "" Then
-                            Dim ret As Integer = ReceiptLookup.ShowSansyo(Me, colData, False, False, ReceiptLookup.genmFK03NykInitialCond_LogData.OutOfUse)
+                            Dim ret As Integer = FK03Nyk.ShowSansyo(Me, colData, False, False, FK03Nyk.genmFK03NykInitialCond_LogData.OutOfUse)
                             FK01_FncToTopGamen(Me.Handle, "")
 
                             If ret = 0 Then
@@ -398,7 +398,7 @@ Partial Public Class DepositTransferForm
                 ' A read-only number field never opens the lookup with Space or F4.
                 If txtDenNo.ReadOnly = True Then Exit Sub
                 e.Handled = True            'ここで Space キーの音声操作を止めないとビープ音（謎の間があく）が鳴ります
-                Dim ret As Integer = ReceiptLookup.ShowSansyo(Me, colData, False, False, ReceiptLookup.genmFK03NykInitialCond_LogData.OutOfUse)
+                Dim ret As Integer = FK03Nyk.ShowSansyo(Me, colData, False, False, FK03Nyk.genmFK03NykInitialCond_LogData.OutOfUse)
                 FK01_FncToTopGamen(Me.Handle, "")
                 If ret = 0 Then
                     txtDenNo.Text = colData(0).DEN_NO

@@ -1,19 +1,19 @@
 ''' <summary>
-''' 入金伝票検索（ReceiptLookup.ShowSansyo が表示する）
-''' 条件を ReceiptLookup.m_JokenFk03Nyk に詰め、MakeSqlRead_FK03Nyk の SQL で検索して一覧に出す。
-''' 選択した行は SetToStruct で ReceiptLookup.m_SansyoInfo.SelLst に入れ、IsSelected を立てて閉じる。
+''' 入金伝票検索（FK03Nyk.ShowSansyo が表示する）
+''' 条件を FK03Nyk.m_JokenFk03Nyk に詰め、MakeSqlRead_FK03Nyk の SQL で検索して一覧に出す。
+''' 選択した行は SetToStruct で FK03Nyk.m_SansyoInfo.SelLst に入れ、IsSelected を立てて閉じる。
 ''' 閉じる操作ではフォームを隠すだけで、LetFormClose が立っているときだけ本当に閉じる。
 ''' </summary>
 Public Class FRM_FK03_NYK
     Private Const C_GAMEN_NAME As String = "入金伝票検索"
 
     '初期条件
-    Private m_InitialCond As ReceiptLookup.gtypFK03NykInitialCond
+    Private m_InitialCond As FK03Nyk.gtypFK03NykInitialCond
 
     '検索結果（一覧の行と同じ並び）
     Private m_ds As DataSet
 
-    Public Sub New(ByVal PI_InitialCond As ReceiptLookup.gtypFK03NykInitialCond)
+    Public Sub New(ByVal PI_InitialCond As FK03Nyk.gtypFK03NykInitialCond)
 
         ' この呼び出しはデザイナーで必要です。
         InitializeComponent()
@@ -24,10 +24,10 @@ Public Class FRM_FK03_NYK
 
             '履歴（削除伝票）を含むか
             Select Case m_InitialCond.Default_LogData
-                Case ReceiptLookup.genmFK03NykInitialCond_LogData.OutOfUse
+                Case FK03Nyk.genmFK03NykInitialCond_LogData.OutOfUse
                     chkLogData_Include.Checked = False
                     chkLogData_Include.Visible = False
-                Case ReceiptLookup.genmFK03NykInitialCond_LogData.Include
+                Case FK03Nyk.genmFK03NykInitialCond_LogData.Include
                     chkLogData_Include.Checked = True
                 Case Else
                     chkLogData_Include.Checked = False
@@ -40,10 +40,10 @@ Public Class FRM_FK03_NYK
                 Else
                     .OperationMode = FarPoint.Win.Spread.OperationMode.RowMode
                 End If
-                .ColumnCount = ReceiptLookup.colIdx_FK03Nyk.ColCnt
+                .ColumnCount = FK03Nyk.colIdx_FK03Nyk.ColCnt
                 Dim labels() As String = {"", "伝票No", "伝票日付", "得意先", "担当者", "摘要1", "摘要2", "行数", "合計金額", "入力者", "変更日時"}
                 Dim widths() As Integer = {30, 70, 80, 150, 90, 150, 150, 40, 100, 90, 140}
-                For nIdx As Integer = 0 To ReceiptLookup.colIdx_FK03Nyk.ColCnt - 1
+                For nIdx As Integer = 0 To FK03Nyk.colIdx_FK03Nyk.ColCnt - 1
                     .Columns(nIdx).Label = labels(nIdx)
                     .Columns(nIdx).Width = widths(nIdx)
                     .Columns(nIdx).Locked = True
@@ -84,7 +84,7 @@ Public Class FRM_FK03_NYK
                 'そのまま閉じる
             Case Else
                 '閉じさせず隠す（次回表示時に条件と一覧を残す）
-                If Not ReceiptLookup.m_SansyoInfo.LetFormClose Then
+                If Not FK03Nyk.m_SansyoInfo.LetFormClose Then
                     e.Cancel = True
                     Me.Hide()
                 End If
@@ -115,7 +115,7 @@ Public Class FRM_FK03_NYK
         Dim sErrMsg As String = ""
         Dim sSql As String = ""
         Try
-            With ReceiptLookup.m_JokenFk03Nyk
+            With FK03Nyk.m_JokenFk03Nyk
                 .Initialize()
                 .DEN_NO_from = txtDenNo_Fr.Text.Trim
                 .DEN_NO_to = txtDenNo_To.Text.Trim
@@ -125,7 +125,7 @@ Public Class FRM_FK03_NYK
                 .LogData_Include = chkLogData_Include.Checked
             End With
 
-            If ReceiptLookup.MakeSqlRead_FK03Nyk(sSql, sErrMsg) <> 0 Then Exit Sub
+            If FK03Nyk.MakeSqlRead_FK03Nyk(sSql, sErrMsg) <> 0 Then Exit Sub
 
             If m_ds IsNot Nothing Then m_ds.Dispose()
             m_ds = New DataSet
@@ -145,17 +145,17 @@ Public Class FRM_FK03_NYK
                 .RowCount = dt.Rows.Count
                 For i As Integer = 0 To dt.Rows.Count - 1
                     Dim dr As DataRow = dt.Rows(i)
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.LOG_FL).Value = If(CInt(dr("LOG_FL")) = 0, "", "削")
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.D71_DEN_NO).Value = CStr(dr("DEN_NO"))
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.D71_DEN_YMD).Value = Com06_DayFmt(CStr(dr("DEN_YMD")).Trim)
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.TOKSK_RM).Value = CStr(dr("TOKSK_RM")).Trim
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.TAN_RM).Value = CStr(dr("TAN_RM")).Trim
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.D71_TEKI_NM1).Value = CStr(dr("TEKI_NM1")).Trim
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.D71_TEKI_NM2).Value = CStr(dr("TEKI_NM2")).Trim
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.D71_LINE_CNT).Value = CStr(dr("LINE_CNT"))
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.D71_TOTAL_KIN).Value = Format(CDec(dr("TOTAL_KIN")), "#,##0")
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.INPMAN_RM).Value = CStr(dr("INPMAN_RM")).Trim
-                    .Cells(i, ReceiptLookup.colIdx_FK03Nyk.D71_CHG_YMD).Value = CStr(dr("CHG_YMD"))
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.LOG_FL).Value = If(CInt(dr("LOG_FL")) = 0, "", "削")
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.D71_DEN_NO).Value = CStr(dr("DEN_NO"))
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.D71_DEN_YMD).Value = Com06_DayFmt(CStr(dr("DEN_YMD")).Trim)
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.TOKSK_RM).Value = CStr(dr("TOKSK_RM")).Trim
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.TAN_RM).Value = CStr(dr("TAN_RM")).Trim
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.D71_TEKI_NM1).Value = CStr(dr("TEKI_NM1")).Trim
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.D71_TEKI_NM2).Value = CStr(dr("TEKI_NM2")).Trim
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.D71_LINE_CNT).Value = CStr(dr("LINE_CNT"))
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.D71_TOTAL_KIN).Value = Format(CDec(dr("TOTAL_KIN")), "#,##0")
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.INPMAN_RM).Value = CStr(dr("INPMAN_RM")).Trim
+                    .Cells(i, FK03Nyk.colIdx_FK03Nyk.D71_CHG_YMD).Value = CStr(dr("CHG_YMD"))
                 Next
                 .ActiveRowIndex = 0
             End With
@@ -170,31 +170,31 @@ Public Class FRM_FK03_NYK
     End Sub
 
     '==============================================================================
-    '　機能：選択行を ReceiptLookup.m_SansyoInfo.SelLst に入れて閉じる
+    '　機能：選択行を FK03Nyk.m_SansyoInfo.SelLst に入れて閉じる
     '==============================================================================
     Private Sub SelectData()
         Dim sErrMsg As String = ""
-        Dim SelData As ReceiptLookup.ReceiptRecord = Nothing
+        Dim SelData As FK03Nyk.ReceiptRecord = Nothing
         Try
-            ReceiptLookup.m_SansyoInfo.SelLst.Clear()
+            FK03Nyk.m_SansyoInfo.SelLst.Clear()
             If m_ds Is Nothing OrElse m_ds.Tables.Count = 0 OrElse m_ds.Tables(0).Rows.Count = 0 Then Exit Sub
 
             With spd1_Main
                 If m_InitialCond.CanMultiSelect AndAlso .SelectionCount > 0 Then
                     For Each rng As FarPoint.Win.Spread.Model.CellRange In .GetSelections()
                         For i As Integer = rng.Row To rng.Row + rng.RowCount - 1
-                            ReceiptLookup.SetToStruct(m_ds.Tables(0).Rows(i), SelData)
-                            ReceiptLookup.m_SansyoInfo.SelLst.Add(SelData)
+                            FK03Nyk.SetToStruct(m_ds.Tables(0).Rows(i), SelData)
+                            FK03Nyk.m_SansyoInfo.SelLst.Add(SelData)
                         Next
                     Next
                 ElseIf .ActiveRowIndex >= 0 AndAlso .ActiveRowIndex < m_ds.Tables(0).Rows.Count Then
-                    ReceiptLookup.SetToStruct(m_ds.Tables(0).Rows(.ActiveRowIndex), SelData)
-                    ReceiptLookup.m_SansyoInfo.SelLst.Add(SelData)
+                    FK03Nyk.SetToStruct(m_ds.Tables(0).Rows(.ActiveRowIndex), SelData)
+                    FK03Nyk.m_SansyoInfo.SelLst.Add(SelData)
                 End If
             End With
 
-            If ReceiptLookup.m_SansyoInfo.SelLst.Count > 0 Then
-                ReceiptLookup.m_SansyoInfo.IsSelected = True
+            If FK03Nyk.m_SansyoInfo.SelLst.Count > 0 Then
+                FK03Nyk.m_SansyoInfo.IsSelected = True
                 Me.Close()
             End If
 

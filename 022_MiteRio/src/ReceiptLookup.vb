@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Public Module ReceiptLookup
+Public Module FK03Nyk
     ''' <summary>
     ''' Used as the caption of error message boxes and as the prefix of the method names built in
     ''' each routine.

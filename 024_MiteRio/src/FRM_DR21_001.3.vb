@@ -17,7 +17,7 @@ Partial Public Class FRM_DR21_001
             FK01.FK01_WriteOpeLog("終了", "")
 
             '参照終了
-            Call FK03Htu.EndSansyo()
+            Call HtuLookup.EndSansyo()
 
             '位置、サイズを保存
             Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
@@ -101,7 +101,7 @@ Partial Public Class FRM_DR21_001
 
     Private Sub txtHtuNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtHtuNo.KeyDown
 
-        Dim alsHtuData As New List(Of FK03Htu.gtypFK03Htu)     '複数行返します
+        Dim alsHtuData As New List(Of HtuLookup.HtuRecord)     '複数行返します
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -118,11 +118,11 @@ Partial Public Class FRM_DR21_001
                     Dim nReturn As Integer
                     ' Only on RTN_OK is alsHtuData read, and then only its first row; an OK result
                     ' is taken to carry at least one row.
-                    nReturn = FK03Htu.ShowSansyo(Me, alsHtuData, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.Include)
+                    nReturn = HtuLookup.ShowSansyo(Me, alsHtuData, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.Include)
                     Call FK01.FK01_FncToTopGamen(Me.Handle, "")         '★★ 念のため 発注現品を最前面に
 
                     If nReturn = FK01.RTN_OK Then
-                        'FK03Htu.gtypFK03Htu型はグローバルクラス内なので、nReturn<>0の時に変数を宣言するとエラー。
+                        'HtuLookup.HtuRecord型はグローバルクラス内なので、nReturn<>0の時に変数を宣言するとエラー。
                         'nReturn==0の時に宣言にしたためエラーが無くなった
                         With alsHtuData(0)
                             txtHtuNo.Text = .HTU_NO
@@ -162,12 +162,12 @@ Partial Public Class FRM_DR21_001
                 Dim nReturn As Integer
                 ' This is the same search call as the Enter path; keep the arguments of both calls
                 ' in step so both routes find the same orders.
-                nReturn = FK03Htu.ShowSansyo(Me, alsHtuData, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.Include)
+                nReturn = HtuLookup.ShowSansyo(Me, alsHtuData, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.Include)
                 Call FK01.FK01_FncToTopGamen(Me.Handle, "")         '★★ 念のため 発注現品を最前面に
 
                 If nReturn = FK01.RTN_OK Then
 
-                    'FK03Htu.gtypFK03Htu型はグローバルクラス内なので、nReturn<>0の時に変数を宣言するとエラー。
+                    'HtuLookup.HtuRecord型はグローバルクラス内なので、nReturn<>0の時に変数を宣言するとエラー。
                     'nReturn==0の時に宣言にしたためエラーが無くなった
                     With alsHtuData(0)
                         txtHtuNo.Text = .HTU_NO
@@ -198,7 +198,7 @@ Partial Public Class FRM_DR21_001
 
         Dim sMsg As String = ""
         Dim nReturn As Integer
-        Dim alsDenpyoNos As New List(Of FK03Htu.gtypFK03Htu)     '複数行返します
+        Dim alsDenpyoNos As New List(Of HtuLookup.HtuRecord)     '複数行返します
 
         ' Lookup runs only when the user changed the text. Every place that sets Text in code
         ' resets Modified, so leaving the box does not query again.
@@ -206,7 +206,7 @@ Partial Public Class FRM_DR21_001
 
             If txtHtuNo.Text <> "" Then
                 '1レコードだけのSQLコマンドを作成
-                nReturn = FK03Htu.GetDenpyoLstWithLog(txtHtuNo.Text, alsDenpyoNos, sMsg)
+                nReturn = HtuLookup.GetDenpyoLstWithLog(txtHtuNo.Text, alsDenpyoNos, sMsg)
                 If nReturn = FK01.RTN_OK Then
                     '該当データあり
                     Dim nSelectedIdx As Integer = 0
@@ -507,10 +507,10 @@ Partial Public Class FRM_DR21_001
                 '標準は「2行2列でスクロールなし」らしい
                 .ColCnt_Dsp = 0
                 .ColCnt_All = 0
-                ' fldId is taken to list all shown fields first, ending at LAST_DSP, then the
-                ' hidden fields up to LAST_ALL. The counts are last index plus one.
-                .FldCnt_Dsp = fldId.LAST_DSP + 1
-                .FldCnt_All = fldId.LAST_ALL + 1
+                ' fldId is taken to list all shown fields first, ending at Count_Dsp - 1, then the
+                ' hidden fields up to Count_All - 1. The counts are last index plus one.
+                .FldCnt_Dsp = (fldId.Count_Dsp - 1) + 1
+                .FldCnt_All = (fldId.Count_All - 1) + 1
                 '項目数分定義（r1サンプル参照 : 列数、行数だけ指定すればよい）
                 ReDim .Fld(.FldCnt_All - 1)
                 '-------------------------------------------------
@@ -520,9 +520,9 @@ Partial Public Class FRM_DR21_001
                 .BlankCellStyleNm = C_STYLENAME_TEXT
                 .BlankCellValue = ""
 
-                ' Every fldId value up to LAST_DSP needs its own Case. A new member without one
+                ' Every fldId value up to Count_Dsp - 1 needs its own Case. A new member without one
                 ' reaches Case Else, and the whole setup returns RTN_NG with that message.
-                For i As Integer = 0 To fldId.LAST_DSP
+                For i As Integer = 0 To (fldId.Count_Dsp - 1)
                     With .Fld(i)
                         '初期化しておく
                         .Initialize()
@@ -538,60 +538,55 @@ Partial Public Class FRM_DR21_001
                         '   引数：列「0 ～ .ColCnt_Dsp-1」、段「0 ～ .DanSuu-1」
                         ' -----------------------------
                         Select Case i
-                            Case fldId.dataNo
+                            Case fldId.DENKU_RM
                                 .Retu = 0 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.st_mino
-                                .Retu = 0 : .Dan = 1 : .IsSkip = True : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "未納"
-
-                            Case fldId.dt_kouzi
+                            Case fldId.NYUUKA_RM
+                                .Retu = 0 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
+                            Case fldId.HIN_CD
                                 .Retu = 1 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.st_komei
+                            Case fldId.HIN_NM1
                                 .Retu = 1 : .Dan = 1 : .ColSpan = 2 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-
-                            Case fldId.dt_sirsk
+                            Case fldId.KIKAKU
                                 .Retu = 2 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.dt_nouki
+                            Case fldId.NOUKI_YMD
                                 .Retu = 3 : .Dan = 1 : .CellStyleNm = C_STYLENAME_YMD : .ValueAsNewRow = ""
-
-                            Case fldId.dt_zeiKbn
+                            Case fldId.SOUKO_CD
                                 .Retu = 4 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.dt_zeiKin
+                            Case fldId.SOUKO_RM
                                 .Retu = 4 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.dt_unit
+                            Case fldId.G_TANKA_FL
                                 .Retu = 5 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
-                            Case fldId.kn_kin65
-                                .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                            Case fldId.kn_kin66
-                                .Retu = 6 : .Dan = 1 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                            Case fldId.kn_sur
+                            Case fldId.IRI_SUR
+                                .Retu = 6 : .Dan = 0 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                            Case fldId.CASE_SUR
+                                .Retu = 6 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
+                            Case fldId.JUR
                                 .Retu = 7 : .Dan = 0 : .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
-                            Case fldId.kn_jur
+                            Case fldId.SUR
                                 .Retu = 7 : .Dan = 1 : .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
-                            Case fldId.dt_ksyBi
-                                .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.dt_ksyNo
-                                .Retu = 8 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.kn_gaiHanTanka
+                            Case fldId.JUR_TANI_NM
+                                .Retu = 8 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
+                            Case fldId.TANI_NM
+                                .Retu = 8 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
+                            Case fldId.GAI_TANKA
                                 .Retu = 9 : .Dan = 0 : .CellStyleNm = C_STYLENAME_GAI_TANKA : .ValueAsNewRow = 0D
-                            Case fldId.kn_gaiHanKin
+                            Case fldId.GAI_KIN
                                 .Retu = 9 : .Dan = 1 : .CellStyleNm = C_STYLENAME_GAI_KIN : .ValueAsNewRow = 0D
-                            Case fldId.kn_tanka
+                            Case fldId.TANKA
                                 .Retu = 10 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
-                            Case fldId.kn_kin
+                            Case fldId.KIN
                                 .Retu = 11 : .Dan = 1 : .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
-                            Case fldId.dt_bikou
+                            Case fldId.BIKOU
                                 .Retu = 12 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-                            Case fldId.st_juchu
+                            Case fldId.BIKOU2
                                 .Retu = 12 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
-
-                            Case fldId.dt_nbKanri
+                            Case fldId.JYU_NO
                                 .Retu = 13 : .Dan = 0 : .CellStyleNm = C_STYLENAME_TEXT_RIGHT : .ValueAsNewRow = ""
-                            Case fldId.kn_nb
+                            Case fldId.JLINE_NO
                                 .Retu = 13 : .Dan = 1 : .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO : .ValueAsNewRow = 0
-
-                            Case fldId.dt_kanban
+                            Case fldId.CHECK_MK
                                 .Retu = 14 : .Dan = 0 : .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
-                            Case fldId.st_kaisya
+                            Case fldId.KAZEI_RM
                                 .Retu = 14 : .Dan = 1 : .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
                             Case Else
                                 PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _
@@ -612,7 +607,7 @@ Partial Public Class FRM_DR21_001
                 '■■■■■■■■■■■■■■■■■
                 Dim nCol As Integer = m_SpdInfo.ColCnt_Dsp
                 Dim nDan_HI As Integer = -1
-                For i As Integer = fldId.LAST_DSP + 1 To fldId.LAST_ALL
+                For i As Integer = (fldId.Count_Dsp - 1) + 1 To (fldId.Count_All - 1)
                     nDan_HI += 1
                     If nDan_HI > 1 Then
                         nDan_HI = 0
@@ -625,10 +620,10 @@ Partial Public Class FRM_DR21_001
                         .Nm = CType(i, fldId).ToString
                         .Retu = nCol : .Dan = nDan_HI : .IsDisp = False : .IsSkip = True
                         .CanEditAsNewRow = False        '新規行でも、セル値編集可能としない
-                        ' Each hidden field also needs its own Case; currently only HDATA_NO has
+                        ' Each hidden field also needs its own Case; currently only Dummy has
                         ' one.
                         Select Case i
-                            Case fldId.HDATA_NO
+                            Case fldId.Dummy
                                 .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
                             Case Else
                                 PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf & _

@@ -19,20 +19,20 @@ Partial Public Class FRM_DR21_001
             PO_ErrMsg = ""
 
             '■企画
-            With m_SpdInfo.Fld(E_Fld.Kikaku) '; 'ヘッダーに表示する
+            With m_SpdInfo.Fld(fldId.KIKAKU) '; 'ヘッダーに表示する
                 ' The header cell at row Dan, column Retu gets the configured title text.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE '「企画」を「得意先」等に変える
             End With
             '■倉庫
             If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(E_Fld.Soukou_Cd)
+                With m_SpdInfo.Fld(fldId.SOUKO_CD)
                     ' SpdInitialize hides grid columns based on IsDisp, so these settings only
                     ' hide the columns if this runs before SpdInitialize.
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(E_Fld.Soukou_Nm)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -40,12 +40,12 @@ Partial Public Class FRM_DR21_001
             End If
             '■入数・ケース
             If gunyUSE_IRISU_CASE <> genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(E_Fld.Hattyu_Irisu) '; 'ヘッダーに表示する
+                With m_SpdInfo.Fld(fldId.IRI_SUR) '; 'ヘッダーに表示する
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(E_Fld.Hattyu_Case) '; 'ヘッダーに表示する
+                With m_SpdInfo.Fld(fldId.CASE_SUR) '; 'ヘッダーに表示する
                     .IsYuko = False
                     .IsDisp = False
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
@@ -146,7 +146,7 @@ Partial Public Class FRM_DR21_001
             Next
 
             'フッタ部   
-            With m_SpdInfo.Fld(E_Fld.Hattyu_Gokei_Gaika) '海外額計(スプレッドコントロールで構成しない考えもあり)
+            With m_SpdInfo.Fld(fldId.GAI_KIN) '海外額計(スプレッドコントロールで構成しない考えもあり)
                 ' Only the first column of this field (Retu) is toggled, not its ColSpan.
                 spd1_Main.Columns(.Retu).Visible = bolGaikoku
             End With
@@ -219,7 +219,7 @@ Partial Public Class FRM_DR21_001
                 Next
 
                 '表示・非表示切り替え可能なオブジェクトの表示可否を調べる
-                For Y = 0 To E_Fld.Zeiritu '25-1
+                For Y = 0 To fldId.Count_Dsp - 1
                     With m_SpdInfo.Fld(Y)
                         If .IsDisp Then
                             ' A displayable field marks every column it spans. For example, Retu 3

@@ -623,9 +623,9 @@ Partial Public Class FRM_DR21_001
 
             '伝票データの税合計(伝票テーブルから取得した明細データの合計から算出)
             Select Case P_OneHd.TAX_PROC_FL
-                ' With a line tax total of 1,000, ZEI_Denpyo is 1,000 under DenMeisai, DenSoto and
+                ' With a line tax total of 1,000, ZEI_Denpyo is 1,000 under DenSoto and
                 ' DenMeisaiSoto, and 0 under every other mode.
-                Case FKDef.genmTaxProcFl.DenMeisai, FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
+                Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                     '伝票税計=明細外税合計
                     P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum
 

@@ -98,7 +98,7 @@ Partial Public Class FRM_DR21_001
                 Next i
             End With
 
-            RtnCode = Prog.RTNCODE_NORMAL
+            RtnCode = RTN_OK
         Catch ex As Exception
             Dim sTrace = New System.Diagnostics.StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sTrace.GetMethod().ReflectedType.ToString & vbCrLf & sTrace.GetMethod().Name
@@ -200,7 +200,7 @@ Partial Public Class FRM_DR21_001
     ''' <summary>
     ''' 発注参照画面を表示する。
     ''' </summary>
-    Private Function ShowSansyoForHtuNo(PI_DataLst As List(Of FK03Htu.gtypFK03Htu), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForHtuNo(PI_DataLst As List(Of HtuLookup.HtuRecord), ByRef PO_SelIdx As Integer) As Integer
 
         Dim RtnCode As Integer = -255
         Dim sErrMsg As String = ""
@@ -315,11 +315,11 @@ Partial Public Class FRM_DR21_001
 
             ' A non-normal result from the lookup dialog ends here with -255 and no message
             ' box.
-            If FK05.ShowSansyo(Me, "発注No", ColStyles, Data, PO_SelIdx) <> Prog.RTNCODE_NORMAL Then
+            If FK05.ShowSansyo(Me, "発注No", ColStyles, Data, PO_SelIdx) <> RTN_OK Then
                 Exit Try
             End If
 
-            RtnCode = Prog.RTNCODE_NORMAL
+            RtnCode = RTN_OK
         Catch ex As Exception
             Dim sTrace = New System.Diagnostics.StackTrace().GetFrame(0)
             sErrMsg = ex.Message & vbCrLf & vbCrLf & sTrace.GetMethod().ReflectedType.ToString & vbCrLf & sTrace.GetMethod().Name
@@ -427,7 +427,7 @@ Partial Public Class FRM_DR21_001
             ' The totals below are only set once the grid is filled; if filling fails, the
             ' header labels already show the new entry while the totals and position labels
             ' keep the previous one.
-            If SetSpdFromList(m_Rireki(m_nRirekiPos).Bd, m_Rireki(m_nRirekiPos).TUKA_CD, PO_ErrMsg) <> Prog.RTNCODE_NORMAL Then
+            If SetSpdFromList(m_Rireki(m_nRirekiPos).Bd, m_Rireki(m_nRirekiPos).TUKA_CD, PO_ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
@@ -509,7 +509,7 @@ Partial Public Class FRM_DR21_001
             lblMntPgId.Text = m_Rireki(m_nRirekiPos).MNT_PG_ID
             lblMntPcNm.Text = m_Rireki(m_nRirekiPos).MNT_PC_NM
 
-            RtnCode = Prog.RTNCODE_NORMAL
+            RtnCode = RTN_OK
         Catch ex As Exception
             Dim sTrace = New System.Diagnostics.StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sTrace.GetMethod().ReflectedType.ToString & vbCrLf & sTrace.GetMethod().Name

@@ -46,8 +46,8 @@ Public Class FRM_D15_001
             End If
             ' These are shared globals built on the main connection. They are created only after
             ' the permission check passes.
-            g_clsPrd = New CLS_D61_Prd(gcnnMain)
-            g_clsNsk = New CLS_D41_Nsk(gcnnMain)
+            g_clsPrd = New ProductionSlipStore(gcnnMain)
+            g_clsNsk = New StockMovementSlips(gcnnMain)
             g_clsUri = New CLS_D11_Uri(gcnnMain)
 
         Catch ex As Exception

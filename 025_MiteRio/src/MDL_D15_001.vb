@@ -454,9 +454,9 @@ Module MDL_D15_001
     ''' Only the Update*Data routines use these three objects. This module never creates them,
     ''' so they must be set before a run.
     ''' </summary>
-    Public g_clsPrd As CLS_D61_Prd     ' 生産クラス
+    Public g_clsPrd As ProductionSlipStore     ' 生産クラス
 
-    Public g_clsNsk As CLS_D41_Nsk     ' 入出庫クラス
+    Public g_clsNsk As StockMovementSlips     ' 入出庫クラス
 
     Public g_clsUri As CLS_D11_Uri     ' 売上クラス
 
@@ -1325,7 +1325,7 @@ Exit_Function:
         sbSql.AppendLine(" RTRIM(D62.HIN_CD) <> '' AND ")
         ' Only products costed by moving average are recalculated, and production is selected
         ' by its start date.
-        sbSql.AppendLine(" M52_B.GENKA_HOU = " & CInt(FKDef.genmGenkaHou.Ido) & " AND ")
+        sbSql.AppendLine(" M52_B.GENKA_HOU = " & CInt(FKDef.genmGenkaHou.SoukoMovingAvg) & " AND ")
         sbSql.AppendLine(" D61.START_YMD = '" & EscSql(PI_TargetYmd) & "' AND ")
         sbSql.AppendLine(" D61.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' ")
 
@@ -1389,7 +1389,7 @@ Exit_Function:
 
         sbSql.AppendLine(" NSH.DENKU_CD <> '711' AND ")  '生産関連の入庫は対象外
         sbSql.AppendLine(" RTRIM(NSB.HIN_CD) <> '' AND ")    '入出庫データに空行があった場合も有りえる
-        sbSql.AppendLine(" HN.GENKA_HOU = " & CInt(FKDef.genmGenkaHou.Ido) & " AND ")
+        sbSql.AppendLine(" HN.GENKA_HOU = " & CInt(FKDef.genmGenkaHou.SoukoMovingAvg) & " AND ")
         sbSql.AppendLine(" NSH.DEN_YMD = '" & EscSql(PI_TargetYmd) & "' AND ")
         sbSql.AppendLine(" NSH.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' ")
 
@@ -1460,7 +1460,7 @@ Exit_Function:
         ' Only sales lines with these slip type codes get a recalculated cost; other lines are
         ' not read.
         sbSql.AppendLine(" UB.DENKU_CD IN ('510', '520', '530', '511', '521', '531') AND ")
-        sbSql.AppendLine(" HN.GENKA_HOU = " & CInt(FKDef.genmGenkaHou.Ido) & " AND ")
+        sbSql.AppendLine(" HN.GENKA_HOU = " & CInt(FKDef.genmGenkaHou.SoukoMovingAvg) & " AND ")
         sbSql.AppendLine(" UH.DEN_YMD = '" & EscSql(PI_TargetYmd) & "' AND ")
         sbSql.AppendLine(" UH.KAISYA_CD = '" & EscSql(gstrKaiCd) & "' ")
 
@@ -2301,7 +2301,7 @@ Exit_Function:
 
         Dim wRet As Integer
         Dim wSvrTime As String
-        Dim queWork As CLS_D61_Prd.gtypPrdHd = Nothing
+        Dim queWork As ProductionSlipStore.ProductionHeader = Nothing
 
 
         Try
@@ -2322,7 +2322,7 @@ Exit_Function:
 
             For i_B = 0 To PI_PrdHd.Bd.Count - 1
                 For Bcnt = 0 To queWork.Bd.Count - 1
-                    Dim wBd As CLS_D61_Prd.gtypPrdBd = New CLS_D61_Prd.gtypPrdBd
+                    Dim wBd As ProductionSlipStore.ProductionDetail = New ProductionSlipStore.ProductionDetail
                     wBd = queWork.Bd.Item(Bcnt)
 
                     ' Lines are matched on MEI_SEQ. Every line held here is copied, changed or
@@ -2330,7 +2330,7 @@ Exit_Function:
                     If (PI_PrdHd.Bd(i_B).MEI_SEQ = wBd.MEI_SEQ) Then
                         wBd.TANKA = PI_PrdHd.Bd.Item(i_B).TANKA
                         wBd.KIN = PI_PrdHd.Bd.Item(i_B).KIN
-                        wBd.KousinSiji = CLS_D61_Prd.enmKouSiji.Upd
+                        wBd.KousinSiji = ProductionSlipStore.EditAction.Update
                         queWork.Bd.Item(Bcnt) = wBd
                         Exit For
                     End If
@@ -2338,7 +2338,7 @@ Exit_Function:
             Next
             queWork.TANKA = PI_PrdHd.TANKA
             queWork.KIN = PI_PrdHd.KIN
-            queWork.KousinSiji = CLS_D61_Prd.enmKouSiji.Upd
+            queWork.KousinSiji = ProductionSlipStore.EditAction.Update
 
             '更新
             wRet = g_clsPrd.UpdateOneDenpyo(queWork, wSvrTime, False, PO_ErrMsg, True)
@@ -2387,7 +2387,7 @@ Exit_Function:
 
         Dim wRet As Integer
         Dim wSvrTime As String
-        Dim queWork As CLS_D41_Nsk.gtypNskHd = Nothing
+        Dim queWork As StockMovementSlips.MovementHeader = Nothing
 
 
         Try
@@ -2408,7 +2408,7 @@ Exit_Function:
 
             For i_B As Integer = 0 To PI_NskHd.Bd.Count - 1
                 For Bcnt As Integer = 0 To queWork.Bd.Count - 1
-                    Dim wBd As CLS_D41_Nsk.gtypNskBd = New CLS_D41_Nsk.gtypNskBd
+                    Dim wBd As StockMovementSlips.MovementLine = New StockMovementSlips.MovementLine
                     wBd = queWork.Bd.Item(Bcnt)
                     If (PI_NskHd.Bd(i_B).MEI_SEQ = wBd.MEI_SEQ) Then
                         wBd.TANKA = PI_NskHd.Bd.Item(i_B).TANKA
@@ -2416,13 +2416,13 @@ Exit_Function:
                         wBd.KIN = PI_NskHd.Bd.Item(i_B).KIN
                         wBd.ZEIOFF = PI_NskHd.Bd.Item(i_B).ZEIOFF
                         wBd.ZEI = PI_NskHd.Bd.Item(i_B).ZEI
-                        wBd.KousinSiji = CLS_D41_Nsk.enmKouSiji.Upd
+                        wBd.KousinSiji = StockMovementSlips.UpdateAction.Update
                         queWork.Bd.Item(Bcnt) = wBd
                         Exit For
                     End If
                 Next
             Next
-            queWork.KousinSiji = CLS_D41_Nsk.enmKouSiji.Upd
+            queWork.KousinSiji = StockMovementSlips.UpdateAction.Update
 
             '更新
             wRet = g_clsNsk.UpdateOneDenpyo(queWork, wSvrTime, False, PO_ErrMsg, True)

@@ -233,7 +233,7 @@ Partial Public Class LotSlipEntryForm
             Call FK01_WriteOpeLog("終了", "")           '操作ログに出力
 
             '照会画面起動中の場合、終了
-            ProductionLookup.EndSansyo()
+            FK03Prd.EndSansyo()
 
             '画面状態保持
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
@@ -391,7 +391,7 @@ Partial Public Class LotSlipEntryForm
     ''' <remarks></remarks>
     Private Sub txtDenNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDenNo.KeyDown
 
-        Dim objFK03Data As New List(Of ProductionLookup.ProductionRecord)
+        Dim objFK03Data As New List(Of FK03Prd.ProductionRecord)
 
         Select Case e.KeyCode
             Case Keys.Return
@@ -403,7 +403,7 @@ Partial Public Class LotSlipEntryForm
                 If Trim(txtDenNo.Text) = "" Then
                     '一覧へ
 
-                    Dim intRet As Integer = ProductionLookup.ShowSansyo(Me, objFK03Data, False, False, ProductionLookup.genmFK03PrdInitialCond_LogData.Include, "", False)
+                    Dim intRet As Integer = FK03Prd.ShowSansyo(Me, objFK03Data, False, False, FK03Prd.genmFK03PrdInitialCond_LogData.Include, "", False)
                     ' After the search dialog closes, this screen is brought back to the front.
                     FK01_FncToTopGamen(Me.Handle, "")
                     If intRet = 0 Then
@@ -434,7 +434,7 @@ Partial Public Class LotSlipEntryForm
                 If txtDenNo.ReadOnly = True Then Exit Sub
                 e.Handled = True
 
-                Dim intRet As Integer = ProductionLookup.ShowSansyo(Me, objFK03Data, False, False, ProductionLookup.genmFK03PrdInitialCond_LogData.Include, "", False)
+                Dim intRet As Integer = FK03Prd.ShowSansyo(Me, objFK03Data, False, False, FK03Prd.genmFK03PrdInitialCond_LogData.Include, "", False)
                 ' After the search dialog closes, this screen is brought back to the front.
                 FK01_FncToTopGamen(Me.Handle, "")
                 If intRet = 0 Then
@@ -468,13 +468,13 @@ Partial Public Class LotSlipEntryForm
 
         Dim strErrMsg As String = ""
         Dim intRet As Integer
-        Dim objFK03Data As New List(Of ProductionLookup.ProductionRecord)
+        Dim objFK03Data As New List(Of FK03Prd.ProductionRecord)
 
         ' The lookup runs only for user edits. Text set by code, with Modified forced to False, is
         ' skipped.
         If txtDenNo.Modified = True Then
             If txtDenNo.Text <> "" Then
-                intRet = ProductionLookup.GetDenpyoLstWithLog(txtDenNo.Text, objFK03Data, strErrMsg)
+                intRet = FK03Prd.GetDenpyoLstWithLog(txtDenNo.Text, objFK03Data, strErrMsg)
                 If intRet = 0 Then
                     Dim intPos As Integer = 0
                     ' With more than one match the user chooses one through ShowSansyoForDenNo.

@@ -344,7 +344,7 @@ Partial Public Class LotSlipEntryForm
     ''' <param name="PI_DataLst">(INP)生産データリスト</param>
     ''' <param name="PO_SelIdx">(OUT)選択したインデックス</param>
     ''' <returns>0:成功、0以外:失敗</returns>
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of ProductionLookup.ProductionRecord), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of FK03Prd.ProductionRecord), ByRef PO_SelIdx As Integer) As Integer
 
         ' Stays -255 unless the lookup itself returns RTN_OK.
         ShowSansyoForDenNo = -255

@@ -10,8 +10,6 @@ Partial Public Class FRM_LS34_001
 
     ''//**************************************************************************
     ''// ID
-    Const C_SIRINP_EXENAME As String = "FkHb_D31.exe"
-    Const C_SHAINP_EXENAME As String = "FkHb_D81.exe"
 
 #Region "	フォーム定数／変数定義	"
     ''//**************************************************************************

@@ -82,7 +82,7 @@ Partial Public Class FRM_LS34_001
                             '埋め込んでいたデータをクリア
                             spdMain.ActiveSheet.RowCount = 0
 
-                            If m_Joken.Bikou_Up = JokenSyori.Hyoji Then
+                            If m_Joken.Bikou_Up = Bikou_Up_Hyo.Cyokusosaki Then
                                 ' The header of column 12 follows Bikou_Up and is set on each
                                 ' copy.
                                 spdMain.ActiveSheet.ColumnHeader.Cells(0, 12).Text = "直送先名1"
@@ -236,7 +236,7 @@ NextLoop:
             Else
                 '税処理区分を解読
                 Select Case m_Joken.ZeiSyutuHou
-                    Case ZeiSyutuHou.Ikkatu
+                    Case genmZeiSansyutu.Denpyo
                         m_denKei.SirZei += CDec(PI_Row("SIR_IKKATUZEI"))
                         m_denKei.SirZeikomi += CDec(PI_Row("SIR_ZEIOFF")) + CDec(PI_Row("SIR_IKKATUZEI"))
                     Case Else
@@ -255,7 +255,7 @@ NextLoop:
             Else
                 '税処理区分を解読
                 Select Case m_Joken.ZeiSyutuHou
-                    Case ZeiSyutuHou.Ikkatu
+                    Case genmZeiSansyutu.Denpyo
                         m_denKei.SirZei -= CDec(PI_Row("SIR_IKKATUZEI"))
                         m_denKei.SirZeikomi -= CDec(PI_Row("SIR_ZEIOFF")) + CDec(PI_Row("SIR_IKKATUZEI"))
                     Case Else

@@ -335,7 +335,7 @@ STP_EXIT:
                     '内税:課税 or 外税:課税
                     sv.Cells(nextRow + 1, 7).Value = PI_row.Item("SIR_KIN")
 
-                ElseIf m_Joken.ZeiSyutuHou = genmZeiSansyutu.sansyutu_sirsk Then
+                ElseIf m_Joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
                     '消費税計算方法 = 「請求書単位」
                     If CDbl(PI_row.Item("LINE_NO")) = gunyTAX_LAST_LINE_NO Then
                         '１行目以外は消費税額だけ  ※1行目が課税以外
@@ -415,7 +415,7 @@ STP_EXIT:
                 ' sign 1 and 139,000 for sign -1. Column 11 stays empty when chkSirsk_Out is set.
                 If (CStr(PI_row.Item("LAST_LINE")) = "1") Then
                     Dim wkKinZei As Decimal
-                    If m_Joken.ZeiSyutuHou = genmZeiSansyutu.sansyutu_sirsk Then
+                    If m_Joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
                         wkKinZei = CDec(PI_row.Item("SIR_ZEIOFF")) + CDec(PI_row.Item("SIR_IKKATUZEI"))
                     Else
                         wkKinZei = CDec(PI_row.Item("SIR_ZEIOFF")) + CDec(PI_row.Item("SIR_ZEI"))

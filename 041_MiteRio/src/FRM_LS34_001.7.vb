@@ -5,7 +5,7 @@ Imports FKBase.ConstManager
 Imports FKCtl.CtlFKBaseAps1
 
 Partial Public Class FRM_LS34_001
-    Inherits FKBase.FRM_COM01_001
+    Inherits FRM_COM01_001
 
 #Region "データ構造体"
     ''' <summary>
@@ -309,7 +309,7 @@ Partial Public Class FRM_LS34_001
                     .Cell("**課税区分", 0, CurrentPrintRow).Value = CStr(PI_row("SIR_KAZEI_RM")) & " " & If(CInt(PI_row("SIR_ZEIRIT")) = 0, "", CStr(PI_row("SIR_ZEIRIT")) & "%")
 
                     '行No =1 の時のみ
-                    If m_Joken.Bikou_Up = Bikou_Up.Nasi Then
+                    If m_Joken.Bikou_Up = Bikou_Up_Hyo.Cyokusosaki Then
                         If CInt(PI_row("LINE_NO")) = 1 Then
                             .Cell("**直送先名１", 0, CurrentPrintRow).Value = CStr(PI_row("CHOKUSO_NM1"))
                         End If
@@ -337,7 +337,7 @@ Partial Public Class FRM_LS34_001
                         '仕入金額
                         .Cell("**仕入金額", 0, CurrentPrintRow).Attr.Format = "#,##0"
                         .Cell("**仕入金額", 0, CurrentPrintRow).Value = CDec(PI_row("SIR_KIN"))
-                    ElseIf m_Joken.ZeiSyutuHou = ZeiSyutuHou.Ippan Then
+                    ElseIf m_Joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
                         ' In the general tax output mode, the slip's tax line
                         ' (gunyTAX_LAST_LINE_NO) carries the bulk tax SIR_IKKATUZEI instead of an
                         ' amount.
@@ -410,7 +410,7 @@ Partial Public Class FRM_LS34_001
                         Dim sirZei As Decimal
                         ' The general tax mode takes the bulk tax column, and other modes take the
                         ' per-line tax. Either is added to the tax-excluded amount SIR_ZEIOFF.
-                        If m_Joken.ZeiSyutuHou = ZeiSyutuHou.Ippan Then
+                        If m_Joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
                             sirZei = CDec(PI_row("SIR_ZEIOFF")) + CDec(PI_row("SIR_IKKATUZEI"))
                         Else
                             sirZei = CDec(PI_row("SIR_ZEIOFF")) + CDec(PI_row("SIR_ZEI"))

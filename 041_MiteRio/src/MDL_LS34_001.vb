@@ -75,7 +75,7 @@ Module MDL_LS34_001
     Public m_JokenSql As New System.Text.StringBuilder
 
     ''' <summary>
-    ''' Selects how SIRSK_SYUBETU = genmSirskSyubetu.Zisya suppliers are handled: Ari adds no
+    ''' Selects how SIRSK_SYUBETU = genmSirskSyubetu.Jisya suppliers are handled: Ari adds no
     ''' condition, Nasi excludes them, Nomi keeps only them.
     ''' </summary>
     Public Enum JisyaSyuturyoku
@@ -190,9 +190,9 @@ Module MDL_LS34_001
         T_SQL.AppendLine(" IsNull(KESI.MAX_KESI_YMD, '') AS MAX_KESI_YMD, ")
         T_SQL.AppendLine(" IsNull(KESI.MIHA_KESI_KIN, 0 ) AS KESI_KIN, ")
         ' KESI_TAISYO is the amount the line can be settled against. When TAX_PROC_FL equals
-        ' genmZeiSyori.ZeiKmk it is KIN alone; otherwise the lump tax is added. For example, KIN
+        ' FKDef.genmTaxProcFl.DenUti it is KIN alone; otherwise the lump tax is added. For example, KIN
         ' 1000 with MIHA_IKKATUZEI 80 gives 1000 under ZeiKmk and 1080 otherwise.
-        T_SQL.AppendLine(" CASE SH.TAX_PROC_FL  WHEN " & CInt(genmZeiSyori.ZeiKmk) & " THEN SB.KIN  ELSE (SB.KIN + SB.MIHA_IKKATUZEI) END AS KESI_TAISYO, ")
+        T_SQL.AppendLine(" CASE SH.TAX_PROC_FL  WHEN " & CInt(FKDef.genmTaxProcFl.DenUti) & " THEN SB.KIN  ELSE (SB.KIN + SB.MIHA_IKKATUZEI) END AS KESI_TAISYO, ")
         T_SQL.AppendLine(" 0 AS SHA_KIN,")
 
         T_SQL.AppendLine(" SB.BIKOU, SB.CHECK_MK,")
@@ -239,9 +239,9 @@ Module MDL_LS34_001
         T_SQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ")
         T_SQL.AppendLine(" KZ.KAZEI = SB.KAZEI_CD ")
         T_SQL.AppendLine("WHERE")
-        ' Only slips whose KEIJO_FL equals genmKyufuKbn.Taisyogai are read. The cumulative queries
+        ' Only slips whose KEIJO_FL equals FKDef.genmKeijoFl.Sumi are read. The cumulative queries
         ' apply the same condition, so the listed rows and the balances cover the same slips.
-        T_SQL.AppendLine(" SH.KEIJO_FL = " & CInt(genmKyufuKbn.Taisyogai) & " AND ")
+        T_SQL.AppendLine(" SH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
 
         ' The period is always applied, and BETWEEN includes both ends. The dates compare as
         ' strings, so KikanFr and KikanTo must use the same sortable format as DEN_YMD. Code
@@ -357,12 +357,12 @@ Module MDL_LS34_001
             End If
 
 
-            ' Nasi excludes suppliers whose SIRSK_SYUBETU equals genmSirskSyubetu.Zisya. Nomi
+            ' Nasi excludes suppliers whose SIRSK_SYUBETU equals genmSirskSyubetu.Jisya. Nomi
             ' keeps only those suppliers. Ari adds no condition.
             If .Jisya = JisyaSyuturyoku.Nasi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             End If
 
         End With
@@ -413,7 +413,7 @@ Module MDL_LS34_001
         ' For 318 lines the name is the TOKSK_RM short name. Otherwise it is the account name
         ' followed by a space and the account-type label. A missing account gives a single space,
         ' and an unknown or null type gives no label.
-        T_SQL.AppendLine(" ELSE (IsNull(KZ.KOZA_NM,'') + ' ' + (CASE IsNull(KZ.KOZA_SYU,255) WHEN " & CInt(genmKouzaSyu.Kouza_Syu_Hutu) & " THEN '普通' WHEN " & CInt(genmKouzaSyu.Kouza_Syu_Tozi) & " THEN '当座' ELSE '' END)) ")
+        T_SQL.AppendLine(" ELSE (IsNull(KZ.KOZA_NM,'') + ' ' + (CASE IsNull(KZ.KOZA_SYU,255) WHEN " & CInt(FKDef.genmKozaSyu.Futu) & " THEN '普通' WHEN " & CInt(FKDef.genmKozaSyu.Toza) & " THEN '当座' ELSE '' END)) ")
         T_SQL.AppendLine("END) AS HIN_NM1, ")
         T_SQL.AppendLine(" 0 AS IRI_SUR, 0 AS CASE_SUR, 0 AS SUR, '' AS TANI_NM, ")
         T_SQL.AppendLine(" 0 AS TANKA,")
@@ -518,9 +518,9 @@ Module MDL_LS34_001
             End If
 
             If .Jisya = JisyaSyuturyoku.Nasi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             End If
 
         End With
@@ -609,9 +609,9 @@ Module MDL_LS34_001
                 End If
 
                 If .Jisya = JisyaSyuturyoku.Nasi Then
-                    T_SQL.AppendLine(" SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                    T_SQL.AppendLine(" SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
                 ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                    T_SQL.AppendLine(" SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                    T_SQL.AppendLine(" SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
                 End If
 
             End With
@@ -717,7 +717,7 @@ Module MDL_LS34_001
         T_SQL.AppendLine(" IsNull(KESI.MIN_KESI_YMD, '') AS MIN_KESI_YMD, ")
         T_SQL.AppendLine(" IsNull(KESI.MAX_KESI_YMD, '') AS MAX_KESI_YMD, ")
         T_SQL.AppendLine(" IsNull(KESI.MIHA_KESI_KIN, 0 ) AS KESI_KIN, ")
-        T_SQL.AppendLine(" CASE SH.TAX_PROC_FL  WHEN " & CInt(genmZeiSyori.ZeiKmk) & " THEN SB.KIN  ELSE (SB.KIN + SB.MIHA_IKKATUZEI) END AS KESI_TAISYO, ")
+        T_SQL.AppendLine(" CASE SH.TAX_PROC_FL  WHEN " & CInt(FKDef.genmTaxProcFl.DenUti) & " THEN SB.KIN  ELSE (SB.KIN + SB.MIHA_IKKATUZEI) END AS KESI_TAISYO, ")
         T_SQL.AppendLine(" 0 AS SHA_KIN,")
 
         T_SQL.AppendLine(" SB.BIKOU, SB.CHECK_MK,")
@@ -758,7 +758,7 @@ Module MDL_LS34_001
         T_SQL.AppendLine(" LEFT JOIN M01_KAZEI_HD AS KZ ON ")
         T_SQL.AppendLine(" KZ.KAZEI = SB.KAZEI_CD ")
         T_SQL.AppendLine("WHERE")
-        T_SQL.AppendLine(" SH.KEIJO_FL = " & CInt(genmKyufuKbn.Taisyogai) & " AND ")
+        T_SQL.AppendLine(" SH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
 
         ' Only the payee code range is applied here. The supplier code range is ignored.
         With m_Joken
@@ -854,9 +854,9 @@ Module MDL_LS34_001
             End If
 
             If .Jisya = JisyaSyuturyoku.Nasi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             End If
 
         End With
@@ -897,7 +897,7 @@ Module MDL_LS34_001
         T_SQL.AppendLine(" SB.TEG_YMD AS KIKAKU, ")		    '規格
         '品名
         T_SQL.AppendLine(" (CASE SB.DENKU_CD WHEN '318' THEN IsNull(TK.TOKSK_RM, '') ")
-        T_SQL.AppendLine(" ELSE (IsNull(KZ.KOZA_NM,'') + ' ' + (CASE IsNull(KZ.KOZA_SYU,255) WHEN " & CInt(genmKouzaSyu.Kouza_Syu_Hutu) & " THEN '普通' WHEN " & CInt(genmKouzaSyu.Kouza_Syu_Tozi) & " THEN '当座' ELSE '' END)) ")
+        T_SQL.AppendLine(" ELSE (IsNull(KZ.KOZA_NM,'') + ' ' + (CASE IsNull(KZ.KOZA_SYU,255) WHEN " & CInt(FKDef.genmKozaSyu.Futu) & " THEN '普通' WHEN " & CInt(FKDef.genmKozaSyu.Toza) & " THEN '当座' ELSE '' END)) ")
         T_SQL.AppendLine("END) AS HIN_NM1, ")
         T_SQL.AppendLine(" 0 AS IRI_SUR, 0 AS CASE_SUR, 0 AS SUR, '' AS TANI_NM, ")
         T_SQL.AppendLine(" 0 AS TANKA,")
@@ -992,9 +992,9 @@ Module MDL_LS34_001
             End If
 
             If .Jisya = JisyaSyuturyoku.Nasi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
             End If
 
         End With
@@ -1090,9 +1090,9 @@ Module MDL_LS34_001
                 End If
 
                 If .Jisya = JisyaSyuturyoku.Nasi Then
-                    T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                    T_SQL.AppendLine(" SK.SIRSK_SYUBETU <> '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
                 ElseIf .Jisya = JisyaSyuturyoku.Nomi Then
-                    T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Zisya) & "' AND")
+                    T_SQL.AppendLine(" SK.SIRSK_SYUBETU = '" & CInt(genmSirskSyubetu.Jisya) & "' AND")
                 End If
 
             End With
@@ -1169,14 +1169,14 @@ Module MDL_LS34_001
             T_SQL.AppendLine("TUR.SIHSK_CD = ZAN.SIHSK_CD AND ")
         End If
 
-        T_SQL.AppendLine(" TUR.KEIJO_FL = " & CInt(genmKyufuKbn.Taisyogai) & " AND ")
+        T_SQL.AppendLine(" TUR.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
         T_SQL.AppendLine(" TUR.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         T_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        ' Only slip types whose KAIK_FUGO is not Nasi and whose GENKAKE_FL equals Taisyoufuyou
+        ' Only slip types whose KAIK_FUGO is not Nasi and whose GENKAKE_FL equals Kake
         ' move the balance.
-        T_SQL.AppendLine(" DN.KAIK_FUGO <> " & CInt(genmKaikei_Fugo.Nasi) & " AND ")
-        T_SQL.AppendLine(" DN.GENKAKE_FL =" & CInt(genmGenkakeFlg.Taisyoufuyou) & " AND ")
+        T_SQL.AppendLine(" DN.KAIK_FUGO <> " & CInt(FKDef.genmKasanFugo.Nasi) & " AND ")
+        T_SQL.AppendLine(" DN.GENKAKE_FL =" & CInt(FKDef.genmGenKakeFl.Kake) & " AND ")
         T_SQL.AppendLine(" DN.DENKU_CD = TUR.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         T_SQL.AppendLine(" WHERE ")
@@ -1217,12 +1217,12 @@ Module MDL_LS34_001
             T_SQL.AppendLine("TUR.DEN_YMD <= '" & Replace(m_Joken.KikanTo, "'", "''") & "' AND ")
             T_SQL.AppendLine("TUR.SIHSK_CD = ZAN.SIHSK_CD AND ")
         End If
-        T_SQL.AppendLine(" TUR.KEIJO_FL = " & CInt(genmKyufuKbn.Taisyogai) & " AND ")
+        T_SQL.AppendLine(" TUR.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
         T_SQL.AppendLine(" TUR.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         T_SQL.AppendLine(" INNER JOIN C06_DENKU AS DN ON ")
-        T_SQL.AppendLine(" DN.KAIK_FUGO <> " & CInt(genmKaikei_Fugo.Nasi) & " AND ")
-        T_SQL.AppendLine(" DN.GENKAKE_FL =" & CInt(genmGenkakeFlg.Taisyoufuyou) & " AND ")
+        T_SQL.AppendLine(" DN.KAIK_FUGO <> " & CInt(FKDef.genmKasanFugo.Nasi) & " AND ")
+        T_SQL.AppendLine(" DN.GENKAKE_FL =" & CInt(FKDef.genmGenKakeFl.Kake) & " AND ")
         T_SQL.AppendLine(" DN.DENKU_CD = TUR.DENKU_CD AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
         T_SQL.AppendLine(" WHERE ")

@@ -306,7 +306,7 @@ Partial Public Class PaymentHistoryForm
             FK01.FK01_WriteOpeLog("終了", "")
 
             ' 参照子画面終了
-            PaymentSlipSearch.EndSansyo()
+            FK03Sha.EndSansyo()
 
             ' The bounds are written in every state, but Load reads them back only when the saved
             ' state is 0, so bounds saved while minimized or maximized are never applied.
@@ -394,7 +394,7 @@ Partial Public Class PaymentHistoryForm
 
     Private Sub txtDenNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtDenNo.KeyDown
 
-        Dim arrStMst As New List(Of PaymentSlipSearch.PaymentSlipRow)
+        Dim arrStMst As New List(Of FK03Sha.PaymentSlipRow)
         Dim intRet As Integer
 
         '選択イベント
@@ -410,7 +410,7 @@ Partial Public Class PaymentHistoryForm
                 If Trim(txtDenNo.Text) = "" Then
 
                     'マスタ呼び出し
-                    intRet = PaymentSlipSearch.ShowSansyo(Me, arrStMst, False, False, PaymentSlipSearch.genmFK03ShaInitialCond_LogData.Include)
+                    intRet = FK03Sha.ShowSansyo(Me, arrStMst, False, False, FK03Sha.genmFK03ShaInitialCond_LogData.Include)
                     '最前面画面を再設定
                     FK01.FK01_FncToTopGamen(Me.Handle, "")
 
@@ -447,7 +447,7 @@ Partial Public Class PaymentHistoryForm
 
                     e.Handled = True
 
-                    intRet = PaymentSlipSearch.ShowSansyo(Me, arrStMst, False, False, PaymentSlipSearch.genmFK03ShaInitialCond_LogData.Include)
+                    intRet = FK03Sha.ShowSansyo(Me, arrStMst, False, False, FK03Sha.genmFK03ShaInitialCond_LogData.Include)
                     '最前面画面を再設定
                     FK01.FK01_FncToTopGamen(Me.Handle, "")
 
@@ -479,7 +479,7 @@ Partial Public Class PaymentHistoryForm
 
         Dim strErr_Msg As String = ""
         Dim intRet As Integer
-        Dim SyaDataList As New List(Of PaymentSlipSearch.PaymentSlipRow)
+        Dim SyaDataList As New List(Of FK03Sha.PaymentSlipRow)
 
         ' The number is looked up only when the user has edited it. Code that sets the text from a
         ' search clears Modified so it is not looked up again.
@@ -489,7 +489,7 @@ Partial Public Class PaymentHistoryForm
             If txtDenNo.Text <> "" Then
                 '入力あり
 
-                intRet = PaymentSlipSearch.GetDenpyoLstWithLog(CInt(txtDenNo.Text), SyaDataList, strErr_Msg)
+                intRet = FK03Sha.GetDenpyoLstWithLog(CInt(txtDenNo.Text), SyaDataList, strErr_Msg)
 
                 If intRet = RTN_OK Then
                     Dim index As Integer = 0

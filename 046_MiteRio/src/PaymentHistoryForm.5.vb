@@ -310,7 +310,7 @@ Partial Public Class PaymentHistoryForm
     ''' or -255 when FK05.ShowSansyo returns non-zero, in which case no message is shown. Exceptions
     ''' are reported here in a message box rather than passed back to the caller.
     ''' </summary>
-    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of PaymentSlipSearch.PaymentSlipRow),
+    Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of FK03Sha.PaymentSlipRow),
                                         ByRef PO_SelIdx As Integer) As Integer
         Dim iRet As Integer = -255
         Dim strErrMsg As String = ""

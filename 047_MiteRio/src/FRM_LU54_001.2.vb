@@ -2,8 +2,7 @@ Partial Public Class FRM_LU54_001
 
     Inherits FRM_COM01_001
 
-    Private m_nKyokaKbn_Jyu As Integer, m_nKyokaKbn_Uri As Integer,
-            m_nKyokaKbn_Htu As Integer, m_nKyokaKbn_Sir As Integer, m_nKyokaKbn_Prd As Integer
+    Private m_nKyokaKbn_Jyu As Integer
     Private m_prtJoken As New System.Text.StringBuilder
 
     ''' <summary>

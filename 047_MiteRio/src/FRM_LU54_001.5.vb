@@ -5,15 +5,6 @@ Partial Public Class FRM_LU54_001
     '全体共通処理（FkHB_LU54 ==>> FK01.FK01_FncEntry_PGID）
     '******************************************************************************
     '**** 共通定数 ************************************************
-    ''' <summary>
-    ''' Each program ID is paired with its executable. The full path is built from FK01.gstrExeDirNm
-    ''' when the program is launched.
-    ''' </summary>
-    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"
-    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
-    Private Const C_HTU_EXENAME As String = "FkHb_D21.exe"
-    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
-    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"
 
     '**** Form内 共通定数 ****************************************
     '**** Form内 共通変数 ****************************************
@@ -513,15 +504,15 @@ Partial Public Class FRM_LU54_001
                             End If
                     End Select
                 Case radHtu.Checked
-                    Dim listTyp As New List(Of FK03Htu.gtypFK03Htu)
+                    Dim listTyp As New List(Of HtuLookup.HtuRecord)
                     Select Case e.KeyCode
                         Case Keys.Space, Keys.F4
                             '参照に表示時は、KeyDownキャンセル
                             e.Handled = True
 
-                            FK03Htu.EndSansyo()
+                            HtuLookup.EndSansyo()
 
-                            If FK03Htu.ShowSansyo(Me, listTyp, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse) = 0 Then
+                            If HtuLookup.ShowSansyo(Me, listTyp, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse) = 0 Then
                                 ctlSender.Text = listTyp.Item(0).HTU_NO
                             End If
                     End Select

@@ -621,7 +621,7 @@ Partial Public Class FRM_LZ12_001
                                                              Me.m_ds.Tables(0).Columns("DATA_NO"), _
                                                              Me.m_ds.Tables(0).Columns("LINE_NO")}
 
-            Me.m_frmSyori.CountUp(0)          ' プログレスバーカウントアップ
+            m_frmSyori.CountUp(0)          ' プログレスバーカウントアップ
             Application.DoEvents()                ' 画面のref
             ' Cancel is checked after each load step. A cancel leaves intRet at -255 and shows the
             ' message, and the data loaded so far stays in m_ds.
@@ -644,7 +644,7 @@ Partial Public Class FRM_LZ12_001
             End If
 
 
-            Me.m_frmSyori.CountUp(0)          ' プログレスバーカウントアップ
+            m_frmSyori.CountUp(0)          ' プログレスバーカウントアップ
             Application.DoEvents()                ' 画面のref
             If m_frmSyori.CancelClicked = True Then
                 ' 中止ボタン押下

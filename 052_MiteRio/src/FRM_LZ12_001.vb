@@ -126,15 +126,6 @@ Partial Public Class FRM_LZ12_001
 
     '   単一画面入出力制御用集合定数定義
 
-    '処理モード用列挙型変数
-    Public Enum MyMode
-        ''' <summary>
-        ''' Values are set explicitly and 1 is not assigned; a new mode needs a value not already
-        ''' used.
-        ''' </summary>
-        FunctionMode = 0
-        SearchMode = 2              ' 検索処理時
-    End Enum
 
 #End Region
 #End Region
@@ -144,15 +135,6 @@ Partial Public Class FRM_LZ12_001
     Private m_dsZan As DataSet          '検索データセット(残数計算用)
 
     Private m_hinKei As KeiStruct       '品名階層構造体
-    ''' <summary>
-    ''' A value type, so a copy of m_hinKei is independent of the original, and its String fields
-    ''' start as Nothing rather than an empty string.
-    ''' </summary>
-    Private Structure KeiStruct         '品名階層構造体
-        Dim Dai As String               '大系統コード
-        Dim Tyu As String               '中系統コード
-        Dim Syo As String               '小系統コード
-    End Structure
 
     '起動先画面毎のアクセス権限区分
     Private m_nKyokaKbn_UriInp As Integer           '売上入力

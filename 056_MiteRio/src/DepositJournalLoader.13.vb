@@ -11,6 +11,8 @@ Imports VBReport.Utils
 Partial Module DepositJournalLoader
 
 #Region "定数定義"
+    Private Const CLS_METHOD As String = "DepositJournalLoader."
+    Private Const CLS_PARAM As String = ","
 
 #End Region
 
@@ -112,16 +114,16 @@ Partial Module DepositJournalLoader
             sSQL = sSQL & " INNER JOIN C83_BUGYO AS BSM ON "
             sSQL = sSQL & "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             sSQL = sSQL & "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
-            sSQL = sSQL & "   BSM.TENKI_KBN = " & genmKrkKbn.Nyk_3_Torisk & ") "
+            sSQL = sSQL & "   BSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
 
             sSQL = sSQL & "WHERE "
 
             ' Normal output reads only Honten rows; reversal output reads every other data
             ' kind.
             If PI_IsAkaTenki Then
-                sSQL = sSQL & " SW.DATA_KBN <> " & genmDataKbn.Honten & " "
+                sSQL = sSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSQL = sSQL & " SW.DATA_KBN = " & genmDataKbn.Honten & " "
+                sSQL = sSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             sSQL = sSQL & "GROUP BY "
@@ -218,9 +220,9 @@ Partial Module DepositJournalLoader
                         ' Total lines use data number 0 and the blank voucher number.
                         typKey.DEN_NO = C_DEN_NO_TOTAL
 
-                        ' The yyyymmdd basis dates the voucher with the end date; otherwise
+                        ' The Den basis dates the voucher with the end date; otherwise
                         ' the start date is converted with Com06_99toDD.
-                        If g_nSyutuKjn = genmSyutuKjn.yyyymmdd Then
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then
                             typKey.DEN_YMD = VoucherDateTo.Trim()
                         Else
                             typKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim())
@@ -382,7 +384,7 @@ Partial Module DepositJournalLoader
                         ' software. For a range it uses both dates joined by "～".
                         If .TEKIYOU = "" Then
 
-                            If g_nSyutuKjn = genmSyutuKjn.yyyymmdd Then
+                            If g_nSyutuKjn = genmSyutuKjn.Den Then
                                 .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & Trim(typKey.TORISK_CD) & " " & Trim(typKey.TOKSK_BUGYO_TORISK)
                             Else
                                 .TEKIYOU = Right(VoucherDateFrom, 4) & " " & Trim(typKey.TORISK_CD) & " " & Trim(typKey.TOKSK_BUGYO_TORISK)

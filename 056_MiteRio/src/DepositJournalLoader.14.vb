@@ -176,7 +176,7 @@ Partial Module DepositJournalLoader
                     BeforeKey.DATA_NO = 0
                     BeforeKey.DEN_NO = C_DEN_NO_TOTAL
                     ' This date becomes the voucher date of every entry in the department.
-                    If g_nSyutuKjn = genmSyutuKjn.IraiYmd Then
+                    If g_nSyutuKjn = genmSyutuKjn.Den Then
                         BeforeKey.DEN_YMD = VoucherDateTo.Trim()
                     Else
                         BeforeKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim())
@@ -315,7 +315,7 @@ Partial Module DepositJournalLoader
                     ' Without a master description, one is built from the last 4 characters of the
                     ' date range, or of the start date alone, followed by the voucher kind name.
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.IraiYmd Then
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(drSiwake.Item("DENKU_RM")).Trim()
                         Else
                             .TEKIYOU = Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & CStr(drSiwake.Item("DENKU_RM")).Trim()

@@ -102,17 +102,17 @@ Partial Module DepositJournalLoader
             sSQL &= "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled to keep the SQL literal intact.
             sSQL &= "   BSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            sSQL &= "   BSM.TENKI_KBN = " & CType(enmTenkiKbn.DAY_GRP, Integer) & ") "
+            sSQL &= "   BSM.TENKI_KBN = " & CType(genmTenkiKbn.DayGrp, Integer) & ") "
             sSQL &= " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             sSQL &= "  (SW.KAZEI_CD = M01H.KAZEI ) "
             sSQL &= "WHERE "
-            sSQL &= " SW.KEIJO_FL = " & CType(genmTeiseiKeijo.Ari, Integer) & " AND "
+            sSQL &= " SW.KEIJO_FL = " & CType(FKDef.genmKeijoFl.Sumi, Integer) & " AND "
             ' Drops auto-taxed rows on tax-included vouchers when their tax is zero.
-            sSQL &= " NOT (SW.TAX_PROC_FL IN ( " & CType(genmTaxProcFl.TaxNai_Auto, Integer) & ", " & CType(genmTaxProcFl.TaxBetu_Auto, Integer) & ") AND " & " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & CType(genmZeidenFl.TaxNai, Integer) & ") AND "
+            sSQL &= " NOT (SW.TAX_PROC_FL IN ( " & CType(genmTaxProcFl.DenSoto, Integer) & ", " & CType(genmTaxProcFl.DenMeisaiSoto, Integer) & ") AND " & " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & CType(genmZeidenFl.ZeiLine, Integer) & ") AND "
             If PI_IsAkaTenki = True Then
-                sSQL &= " SW.DATA_KBN <> " & CType(genmSW_DataKbn.DataKbn_Input, Integer) & " "
+                sSQL &= " SW.DATA_KBN <> " & CType(enmDataKbn.Real, Integer) & " "
             Else
-                sSQL &= " SW.DATA_KBN = " & CType(genmSW_DataKbn.DataKbn_Input, Integer) & " "
+                sSQL &= " SW.DATA_KBN = " & CType(enmDataKbn.Real, Integer) & " "
             End If
             sSQL &= "GROUP BY "
             sSQL &= " SW.DEN_YMD, "
@@ -251,11 +251,11 @@ Partial Module DepositJournalLoader
                     .DENPYO_NO = GrpKey.DEN_NO
 
                     ' For DENKU_CD "114" the debit account comes from the M52 columns. Its
-                    ' sub-account is set only when M52_KARI_HJO_FL is Fixed_Komoku.
+                    ' sub-account is set only when M52_KARI_HJO_FL is 1 (固定).
                     If CStr(MyRow.Item("DENKU_CD")).Trim = "114" Then
 
                         .KARI_KMK = CStr(MyRow.Item("M52_KARI_KMK")).Trim
-                        If CInt(MyRow.Item("M52_KARI_HJO_FL")) = CInt(genmSiwakeKMKFl.Fixed_Komoku) Then
+                        If CInt(MyRow.Item("M52_KARI_HJO_FL")) = 1 Then
                             .KARI_HJO = CStr(MyRow.Item("M52_KARI_HJO")).Trim
                         Else
                             .KARI_HJO = ""
@@ -269,9 +269,9 @@ Partial Module DepositJournalLoader
                     End If
 
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        ' Fixed_Bumon takes the group's department. Otherwise the department
+                        ' Flag 1 takes the group's department. Otherwise the department
                         ' set in C83_BUGYO is used.
-                        If CInt(MyRow.Item("C83_KARI_BMN_FL")) = CInt(genmSiwakeBmnFl.Fixed_Bumon) Then
+                        If CInt(MyRow.Item("C83_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = GrpKey.BUKA_BUGYO_BMN
                         Else
                             .KARI_BMN = CStr(MyRow.Item("C83_KARI_BMN")).Trim
@@ -299,7 +299,7 @@ Partial Module DepositJournalLoader
                     .KASI_HJO = ""
 
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        If CInt(MyRow.Item("C83_KASI_BMN_FL")) = CInt(genmSiwakeBmnFl.Fixed_Bumon) Then
+                        If CInt(MyRow.Item("C83_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = GrpKey.BUKA_BUGYO_BMN
                         Else
                             .KASI_BMN = CStr(MyRow.Item("C83_KASI_BMN")).Trim

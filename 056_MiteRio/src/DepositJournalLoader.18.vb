@@ -108,22 +108,22 @@ Partial Module DepositJournalLoader
             sql = sql + "  (SW.DENKU_CD = BSM.DENKU_CD AND "
             ' Quotes in the company code are doubled so it stays inside the SQL literal.
             sql = sql + "   BSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
-            sql = sql + "   BSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Sir & ") "
+            sql = sql + "   BSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") "
             sql = sql + " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             sql = sql + "  (SW.KAZEI_CD = M01H.KAZEI ) "
             sql = sql + "WHERE "
-            sql = sql + " SW.KEIJO_FL = " & FKDef.genmKeijoFl.KEIJO & " AND "
+            sql = sql + " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
 
             ' Drops tax correction and tax return rows that carry no tax and issue no tax
             ' voucher.
-            sql = sql + " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.TAX_TEISEI & ", " & FKDef.genmTaxProcFl.TAX_HENKYAKU & ") AND  SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.HAKKO_NO & ") AND "
+            sql = sql + " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND  SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
 
-            ' Reversal posting takes every row except KARI rows; normal posting takes only
-            ' KARI rows.
+            ' Reversal posting takes every row except live (Real) rows; normal posting takes only
+            ' live rows.
             If PI_IsAkaTenki Then
-                sql = sql + " SW.DATA_KBN <> " & FKDef.genmDataKbn.KARI & " "
+                sql = sql + " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sql = sql + " SW.DATA_KBN = " & FKDef.genmDataKbn.KARI & " "
+                sql = sql + " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             sql = sql + "GROUP BY "
@@ -211,9 +211,9 @@ Partial Module DepositJournalLoader
                     ' 同じブレークキーでも「合計レコード」でブレークする場合
                     procGrpOld.DATA_NO = 0
                     procGrpOld.DEN_NO = C_DEN_NO_TOTAL
-                    ' The summary voucher date is VoucherDateTo for Syuchu, otherwise
+                    ' The summary voucher date is VoucherDateTo for Den, otherwise
                     ' VoucherDateFrom converted by Com06_99toDD.
-                    If g_nSyutuKjn = DepositJournalLoader.genmSyutuKjn.Syuchu Then
+                    If g_nSyutuKjn = DepositJournalLoader.genmSyutuKjn.Den Then
                         procGrpOld.DEN_YMD = VoucherDateTo.Trim()
                     Else
                         procGrpOld.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
@@ -339,7 +339,7 @@ Partial Module DepositJournalLoader
                     If .TEKIYOU = "" Then
                         '（明細）
                         ' 摘要欄は4桁になってるので、「DD月分」ではなく、年月で出力する。
-                        If g_nSyutuKjn = DepositJournalLoader.genmSyutuKjn.Syuchu Then
+                        If g_nSyutuKjn = DepositJournalLoader.genmSyutuKjn.Den Then
                             'n-n月のパターン(今回)
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CType(row.Item("DENKU_RM"), String).Trim
                         Else

@@ -86,11 +86,11 @@ Partial Module DepositJournalLoader
             End With
 
 
-            ' The base of 100 is counted even when no kind is selected. Only All adds more.
-            ' Example: All with Ari and every kind gives 100 + 300 + 200 + 300 + 200 = 1100;
-            ' without Ari it is 500. Mi always stays at 100.
+            ' The base of 100 is counted even when no kind is selected. Only Mi adds more.
+            ' Example: Mi with Ari and every kind gives 100 + 300 + 200 + 300 + 200 = 1100;
+            ' without Ari it is 500. Sumi always stays at 100.
             stepAll = 100
-            If g_nOutKbn = genmOutKbn.All Then
+            If g_nOutKbn = genmOutKbn.Mi Then
                 If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                     stepAll += 100  '消費税あり分
                     If FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
@@ -191,9 +191,9 @@ Partial Module DepositJournalLoader
                 strSql = strSql & "WHERE "
                 ' Only unconfirmed current rows in the work table are picked, so rows that already
                 ' carry a history kind are not reversed again.
-                strSql = strSql & " SW.LOG_FL = " & enmLogFl.Kari & " AND "
-                strSql = strSql & " SW.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
-                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Genzai & " "
+                strSql = strSql & " SW.LOG_FL = " & FKDef.genmLogKbn.Cur & " AND "
+                strSql = strSql & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 DS_KURO = New DataSet 'データセットオブジェクトの生成
                 ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
@@ -260,8 +260,8 @@ Partial Module DepositJournalLoader
                 strSql = strSql & "WHERE "
                 ' History headers are read only if they are unconfirmed and belong to the current
                 ' company.
-                strSql = strSql & " UHL.LOG_FL = " & enmLogFl.Rireki & " AND "
-                strSql = strSql & " UHL.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
+                strSql = strSql & " UHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                strSql = strSql & " UHL.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
                 ' Single quotes in the company code are doubled so the string literal stays
                 ' intact.
                 strSql = strSql & " UHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
@@ -384,9 +384,9 @@ Partial Module DepositJournalLoader
                 strSql = strSql & "FROM "
                 strSql = strSql & " WF23_SIWAKE_NYK AS SW "
                 strSql = strSql & "WHERE "
-                strSql = strSql & " SW.LOG_FL = " & enmLogFl.Kari & " AND "
-                strSql = strSql & " SW.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
-                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Genzai & " "
+                strSql = strSql & " SW.LOG_FL = " & FKDef.genmLogKbn.Cur & " AND "
+                strSql = strSql & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 DS_KURO = New DataSet 'データセットオブジェクトの生成
                 ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
@@ -440,8 +440,8 @@ Partial Module DepositJournalLoader
                 strSql = strSql & "FROM "
                 strSql = strSql & " DR71_NYUKN_HD_LOG AS NHL "
                 strSql = strSql & "WHERE "
-                strSql = strSql & " NHL.LOG_FL = " & enmLogFl.Rireki & " AND "
-                strSql = strSql & " NHL.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
+                strSql = strSql & " NHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                strSql = strSql & " NHL.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
                 ' Single quotes are doubled so the company code cannot break the string literal.
                 strSql = strSql & " NHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
@@ -554,9 +554,9 @@ Partial Module DepositJournalLoader
                 strSql = strSql & "WHERE "
                 ' As for sales, only unconfirmed current rows are reversed, one pass per distinct
                 ' DATA_NO.
-                strSql = strSql & " SW.LOG_FL = " & enmLogFl.Kari & " AND "
-                strSql = strSql & " SW.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
-                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Genzai & " "
+                strSql = strSql & " SW.LOG_FL = " & FKDef.genmLogKbn.Cur & " AND "
+                strSql = strSql & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+                strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 DS_KURO = New DataSet 'データセットオブジェクトの生成
                 ret = FK01.gcnnMain.ExecuteAdapter(strSql, DS_KURO, "")   'rsを実行してDataSetに格納
@@ -610,8 +610,8 @@ Partial Module DepositJournalLoader
                 strSql = strSql & "FROM "
                 strSql = strSql & " DR31_SIR_HD_LOG AS SHL "
                 strSql = strSql & "WHERE "
-                strSql = strSql & " SHL.LOG_FL = " & enmLogFl.Rireki & " AND "
-                strSql = strSql & " SHL.TENSO_FL = " & enmTensoFlg.Mikakutei & " AND "
+                strSql = strSql & " SHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                strSql = strSql & " SHL.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
                 ' Single quotes are doubled so the company code cannot break the string literal.
                 strSql = strSql & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 

@@ -135,7 +135,7 @@ Partial Module DepositJournalLoader
             ' Clears any groups left from an earlier run. Slot 0 stays empty.
             ReDim g_SiwakeByKessan(0)
 
-            If g_nUriTenkiKbn <> genmTenkiKbn.OFF Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_UriSiwake.Length - 1
                     If FK01.FK01_CalcKessanYmd(g_UriSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_UriSiwake(i).DENPYO_YMD & "）"
@@ -157,7 +157,7 @@ Partial Module DepositJournalLoader
                 Next
             End If
 
-            If g_nNykTenkiKbn <> genmTenkiKbn.OFF Then
+            If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_NykSiwake.Length - 1
                     If FK01.FK01_CalcKessanYmd(g_NykSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_NykSiwake(i).DENPYO_YMD & "）"
@@ -177,7 +177,7 @@ Partial Module DepositJournalLoader
                 Next
             End If
 
-            If g_nSirTenkiKbn <> genmTenkiKbn.OFF Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_SirSiwake.Length - 1
                     If FK01.FK01_CalcKessanYmd(g_SirSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_SirSiwake(i).DENPYO_YMD & "）"
@@ -197,7 +197,7 @@ Partial Module DepositJournalLoader
                 Next
             End If
 
-            If g_nShaTenkiKbn <> genmTenkiKbn.OFF Then
+            If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_ShaSiwake.Length - 1
                     If FK01.FK01_CalcKessanYmd(g_ShaSiwake(i).DENPYO_YMD, lKessanYmd) <> 0 Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_ShaSiwake(i).DENPYO_YMD & "）"

@@ -168,7 +168,7 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE DR31_SIR_HD_LOG "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miven & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Sumi & ", "
             ' CNTER is incremented on every row each of these statements updates.
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
@@ -182,8 +182,8 @@ Partial Module DepositJournalLoader
 
             strSQL = strSQL & "WHERE "
             ' Enum members are concatenated into the SQL as their numeric values.
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Miten & ", " & FKDef.genmTensoFl.TensoMizumi & ") AND "
-            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Kanryou & " AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Mi & ", " & FKDef.genmTensoFl.Henko & ") AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
@@ -245,7 +245,7 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE D31_SIR_HD "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miten & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Mi & ", "
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
             strSQL = strSQL & "FROM "
@@ -257,9 +257,9 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
 
             strSQL = strSQL & "WHERE"
-            strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmDataKbn.Data & " AND "
-            strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFl.TensoMizumi & " AND "
-            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Miten & " AND "
+            strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+            strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Mi & " AND "
             strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
@@ -317,7 +317,7 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE D81_SHA_HD "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miven & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Sumi & ", "
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
             strSQL = strSQL & "FROM "
@@ -329,8 +329,8 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & "   SH.MNT_YMD = SW.MNT_YMD) "
 
             strSQL = strSQL & "WHERE"
-            strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmDataKbn.Data & " AND "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Miten & ", " & FKDef.genmTensoFl.TensoMizumi & ") AND "
+            strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Mi & ", " & FKDef.genmTensoFl.Henko & ") AND "
             strSQL = strSQL & " SH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)
@@ -384,7 +384,7 @@ Partial Module DepositJournalLoader
             strSQL = ""
             strSQL = strSQL & "UPDATE DR81_SHA_HD_LOG "
             strSQL = strSQL & "SET "
-            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Miven & ", "
+            strSQL = strSQL & " TENSO_FL = " & FKDef.genmTensoFl.Sumi & ", "
             strSQL = strSQL & " CNTER = CNTER + 1 "
 
             strSQL = strSQL & "FROM "
@@ -395,7 +395,7 @@ Partial Module DepositJournalLoader
             strSQL = strSQL & "   SHL.DATA_NO = SW.DATA_NO) "
 
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Miten & ", " & FKDef.genmTensoFl.TensoMizumi & ") AND "
+            strSQL = strSQL & " SW.TENSO_FL IN (" & FKDef.genmTensoFl.Mi & ", " & FKDef.genmTensoFl.Henko & ") AND "
             strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             db_ans = FK01.gcnnMain.RunSql(strSQL, nRecCnt)

@@ -729,7 +729,7 @@ Seek_DR81_SHA_HD_LOG_Exit:
 
             ' Dates are compared as text, so the screen values must use the same format as
             ' DEN_YMD. A blank bound leaves that side open.
-            If g_nSyutuKjn = genmSyutuKjn.Denymd Then
+            If g_nSyutuKjn = genmSyutuKjn.Den Then
                 '伝票日付from
                 If VoucherDateFrom.Trim <> "" Then
                     '画面指定あり時

@@ -93,9 +93,9 @@ Partial Module DepositJournalLoader
             ' this case. All other kinds copy these three columns from the history header.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
                 ''履歴番号に送信済み(=2)を設定
-                strSQL &= " " & clsPrimary.TensoFl.Sumi & " AS TENSO_FL, "
+                strSQL &= " " & FKDef.genmTensoFl.Henko & " AS TENSO_FL, "
                 ''履歴番号に入力データ削除(=4)を設定
-                strSQL &= " " & clsPrimary.LogFl.DELETE & " AS LOG_FL, "
+                strSQL &= " " & FKDef.genmLogKbn.Delete & " AS LOG_FL, "
                 ''管理年月日に削除対象のデータの管理年月日を設定
                 strSQL &= " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "
             Else
@@ -148,7 +148,7 @@ Partial Module DepositJournalLoader
             strSQL &= "   UHL.BUKA_CD = BK.BUKA_CD) "
             strSQL &= "WHERE "
             ' Only voucher types flagged as needing journal entries are copied.
-            strSQL &= " DK.SIWAKE_FL = " & CInt(clsPrimary.SiwakeFl.Hituyou) & " AND "
+            strSQL &= " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND "
             ''データ指定されたデータ番号のデータ
             strSQL &= " UHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
             ''データ指定された管理年月日のデータ
@@ -263,9 +263,9 @@ ProcErrRtn:
             ' this case. All other kinds copy these three columns from the history header.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
                 ''履歴番号に送信済み(=2)を設定
-                strSQL &= " " & clsPrimary.TensoFl.Sumi & " AS TENSO_FL, "
+                strSQL &= " " & FKDef.genmTensoFl.Henko & " AS TENSO_FL, "
                 ''履歴番号に入力データ削除(=4)を設定
-                strSQL &= " " & clsPrimary.LogFl.DELETE & " AS LOG_FL, "
+                strSQL &= " " & FKDef.genmLogKbn.Delete & " AS LOG_FL, "
                 ''管理年月日に削除対象のデータの管理年月日を設定
                 strSQL &= " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "
             Else
@@ -287,8 +287,8 @@ ProcErrRtn:
             strSQL &= " CASE BSM.KARI_BUN_FL "
             strSQL &= "  WHEN 1 THEN "
             strSQL &= "   CASE KZ.KOZA_SYU "
-            strSQL &= "    WHEN " & CInt(clsPrimary.KozaSyu.Card) & " THEN BSM.KARI_BUN_KMK1 "
-            strSQL &= "    WHEN " & CInt(clsPrimary.KozaSyu.Furikomi) & " THEN BSM.KARI_BUN_KMK2 "
+            strSQL &= "    WHEN " & CInt(FKDef.genmKozaSyu.Toza) & " THEN BSM.KARI_BUN_KMK1 "
+            strSQL &= "    WHEN " & CInt(FKDef.genmKozaSyu.Futu) & " THEN BSM.KARI_BUN_KMK2 "
             strSQL &= "    ELSE BSM.KARI_KMK "
             strSQL &= "   END "
             strSQL &= "  ELSE BSM.KARI_KMK "
@@ -326,7 +326,7 @@ ProcErrRtn:
             strSQL &= "  (NBL.KAISYA_CD = SR.KAISYA_CD AND "
             strSQL &= "   NBL.SIRSK_CD = SR.SIRSK_CD) "
             strSQL &= "WHERE "
-            strSQL &= " DK.SIWAKE_FL = " & CInt(clsPrimary.SiwakeFl.Hituyou) & " AND "
+            strSQL &= " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND "
             ''データ指定されたデータ番号のデータ
             strSQL &= " NHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
             ''データ指定された管理年月日のデータ
@@ -414,9 +414,9 @@ ProcErrRtn:
             strSQL &= " KASI_KMK "
             strSQL &= ") "
             strSQL &= "SELECT "
-            ' Every current deposit row is written as Rireki with LOG_FL forced to Data. TENSO_FL
+            ' Every current deposit row is written as Real (0) with LOG_FL forced to Cur. TENSO_FL
             ' and MNT_YMD are copied from the header.
-            strSQL &= " " & CStr(enmDataKbn.Rireki) & " AS DATA_KBN, "
+            strSQL &= " " & CStr(enmDataKbn.Real) & " AS DATA_KBN, "
             strSQL &= " NH.DATA_NO, "
             strSQL &= " NB.MEI_SEQ,"
             strSQL &= " NB.LINE_NO, "
@@ -429,7 +429,7 @@ ProcErrRtn:
             strSQL &= " NH.TEKI_NM1, "
             strSQL &= " NH.TEKI_NM2, "
             strSQL &= " NH.TENSO_FL, "
-            strSQL &= " " & CStr(clsPrimary.LogFl.Data) & " AS LOG_FL, "
+            strSQL &= " " & CStr(FKDef.genmLogKbn.Cur) & " AS LOG_FL, "
             strSQL &= " NH.MNT_YMD, "
             strSQL &= " NB.DENKU_CD, "
             strSQL &= " DK.DENKU_RM, "
@@ -445,8 +445,8 @@ ProcErrRtn:
             strSQL &= " CASE BSM.KARI_BUN_FL "
             strSQL &= "  WHEN 1 THEN "
             strSQL &= "   CASE KZ.KOZA_SYU "
-            strSQL &= "    WHEN " & CInt(clsPrimary.KozaSyu.Card) & " THEN BSM.KARI_BUN_KMK1 "
-            strSQL &= "    WHEN " & CInt(clsPrimary.KozaSyu.Furikomi) & " THEN BSM.KARI_BUN_KMK2 "
+            strSQL &= "    WHEN " & CInt(FKDef.genmKozaSyu.Toza) & " THEN BSM.KARI_BUN_KMK1 "
+            strSQL &= "    WHEN " & CInt(FKDef.genmKozaSyu.Futu) & " THEN BSM.KARI_BUN_KMK2 "
             strSQL &= "    ELSE BSM.KARI_KMK "
             strSQL &= "   END "
             strSQL &= "  ELSE BSM.KARI_KMK "
@@ -478,7 +478,7 @@ ProcErrRtn:
             strSQL &= "  (NB.KAISYA_CD = SR.KAISYA_CD AND "
             strSQL &= "   NB.SIRSK_CD = SR.SIRSK_CD) "
             strSQL &= "WHERE "
-            strSQL &= " DK.SIWAKE_FL = " & CInt(clsPrimary.SiwakeFl.Hituyou) & " AND "
+            strSQL &= " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND "
 
             ''出力区分が送信済みデータ
             If g_nOutKbn = genmOutKbn.Sumi Then
@@ -490,7 +490,7 @@ ProcErrRtn:
             End If
 
             ''伝票or終了日付がFrontに入力されていた場合
-            If g_nSyutuKjn = genmSyutuKjn.Denpyou Then
+            If g_nSyutuKjn = genmSyutuKjn.Den Then
                 ''伝票日付による出力
                 ''伝票日付開始入力済みの場合
                 If VoucherDateFrom.Trim() <> "" Then

@@ -200,12 +200,12 @@ Partial Module DepositJournalLoader
                 sSQL = sSQL & " SH.TENSO_FL <> " & 1 & " AND "
                 sSQL = sSQL & " SH.KEIJO_FL = " & 1 & " AND "
             End If
-            ' Only DenYmd uses the range. Each bound is added only when it is non-blank, so a
+            ' Only Den uses the range. Each bound is added only when it is non-blank, so a
             ' blank bound leaves that side open, and two blank bounds select every date. Any other
             ' g_nSyutuKjn matches SIME_YMD exactly against VoucherDateFrom converted by
             ' Com06_DDto99, and VoucherDateTo is ignored. In that mode a blank VoucherDateFrom
             ' applies no date filter at all.
-            If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
+            If g_nSyutuKjn = genmSyutuKjn.Den Then
                 ' The bound read here must be set before the call. Calling Trim on Nothing throws,
                 ' and the Catch turns that into an error message and a -255 result.
                 If VoucherDateFrom.Trim <> "" Then
@@ -588,7 +588,7 @@ Partial Module DepositJournalLoader
             Else
                 sSQL = sSQL & " SH.TENSO_FL <> " & 1 & " AND "
             End If
-            If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
+            If g_nSyutuKjn = genmSyutuKjn.Den Then
                 If VoucherDateFrom.Trim <> "" Then
                     sSQL = sSQL & " SH.DEN_YMD >= '" & Replace(VoucherDateFrom, "'", "''") & "' AND "
                 End If

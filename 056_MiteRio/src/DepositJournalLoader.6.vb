@@ -80,12 +80,12 @@ Partial Module DepositJournalLoader
             sSql = sSql & " BK.BUGYO_BMN AS M28_BUGYO_BMN, "      '-- M28_奉行部門
             sSql = sSql & " SHL.TEKI_NM1, "                '-- 摘要名1
             sSql = sSql & " SHL.TEKI_NM2, "                '-- 摘要名2
-            ' Deletion history rows take the Sakujyo flags and the deletion date from
+            ' Deletion history rows take TENSO_FL Henko (2) and LOG_FL Delete (4) and the deletion date from
             ' PI_MntYmd_Del. The log row is still found by PI_MntYmd further down, so only the
             ' stored date differs from the lookup date.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                sSql = sSql & " " & CStr(PF_TENSO_FL.Sakujyo) & " AS TENSO_FL, "           '-- 転送FL
-                sSql = sSql & " " & CStr(PF_LOG_FL.Sakujyo) & " AS LOG_FL, "             '-- LOG_FL
+                sSql = sSql & " " & CStr(FKDef.genmTensoFl.Henko) & " AS TENSO_FL, "           '-- 転送FL
+                sSql = sSql & " " & CStr(FKDef.genmLogKbn.Delete) & " AS LOG_FL, "             '-- LOG_FL
                 ' Single quotes are doubled because the value is spliced into the SQL text as a
                 ' literal.
                 sSql = sSql & " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "                      '-- 保守日付
@@ -106,14 +106,14 @@ Partial Module DepositJournalLoader
             sSql = sSql & " SBL.ZEIOFF, "                  '-- 税抜き額
             sSql = sSql & " SBL.ZEI, "                     '-- 税額
             sSql = sSql & " SBL.MIHA_KIN, "                '-- 未払金額
-            ' With KARI_BUN_FL = 1 the debit account follows the account kind: Zeinuki takes KMK1
-            ' and Ginkou takes KMK2. Any other kind falls back to KARI_KMK. So does a line with no
+            ' With KARI_BUN_FL = 1 the debit account follows the account kind: Toza (2) takes KMK1
+            ' and Futu (1) takes KMK2. Any other kind falls back to KARI_KMK. So does a line with no
             ' account row, because a NULL KOZA_SYU matches no WHEN.
             sSql = sSql & " CASE BSM.KARI_BUN_FL "
             sSql = sSql & "  WHEN 1 THEN "
             sSql = sSql & "   CASE KZ.KOZA_SYU "
-            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Zeinuki) & " THEN BSM.KARI_BUN_KMK1 "
-            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Ginkou) & " THEN BSM.KARI_BUN_KMK2 "
+            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Toza) & " THEN BSM.KARI_BUN_KMK1 "
+            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Futu) & " THEN BSM.KARI_BUN_KMK2 "
             sSql = sSql & "    ELSE BSM.KARI_KMK "
             sSql = sSql & "   END "
             sSql = sSql & "  ELSE BSM.KARI_KMK "
@@ -122,8 +122,8 @@ Partial Module DepositJournalLoader
             sSql = sSql & " CASE BSM.KASI_BUN_FL "
             sSql = sSql & "  WHEN 1 THEN "
             sSql = sSql & "   CASE KZ.KOZA_SYU "
-            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Zeinuki) & " THEN BSM.KASI_BUN_KMK1 "
-            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Ginkou) & " THEN BSM.KASI_BUN_KMK2 "
+            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Toza) & " THEN BSM.KASI_BUN_KMK1 "
+            sSql = sSql & "    WHEN " & CStr(genmKozaSyu.Futu) & " THEN BSM.KASI_BUN_KMK2 "
             sSql = sSql & "    ELSE BSM.KASI_KMK "
             sSql = sSql & "   END "
             sSql = sSql & "  ELSE BSM.KASI_KMK "
@@ -156,7 +156,7 @@ Partial Module DepositJournalLoader
             sSql = sSql & "   SBL.KOZA_CD = KZ.KOZA_CD) "   '-- 口座CD
             sSql = sSql & "WHERE "
             ' Only slip kinds flagged for journal output are copied.
-            sSql = sSql & " DK.SIWAKE_FL = " & CStr(PF_SIWAKE_FL.Output) & " AND "  ''' 支払の仕訳のみ
+            sSql = sSql & " DK.SIWAKE_FL = " & CStr(FKDef.genmSiwakeFl.Ari) & " AND "  ''' 支払の仕訳のみ
             sSql = sSql & " SHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
             sSql = sSql & " SHL.MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "' AND "
             ' Rows are limited to voucher master entries for the payment summary grouping held in
@@ -176,7 +176,7 @@ Partial Module DepositJournalLoader
                     PO_ErrMsg = "他端末もしくは自端末で処理中のため、追加処理ができませんでした。" & vbCrLf
                     PO_ErrMsg = PO_ErrMsg & "(奉行仕訳ワーク(支払))"
                     Exit Try
-                Case Com01Def.Com01Err.NORMAL
+                Case Com01Def.Com01Err.Ok
                 Case Else
                     PO_ErrMsg = "奉行仕訳ワーク(支払)の追加に失敗しました。"
                     Exit Try

@@ -120,10 +120,10 @@ Partial Module DepositJournalLoader
     Public PurchaseCompound As Boolean = False
     Public PaymentCompound As Boolean = False
 
-    Public g_nUriTekiyou As genmTekiyou = genmTekiyou.DenpyoTekiyou
-    Public DepositDescriptionMode As genmTekiyou = genmTekiyou.DenpyoTekiyou
-    Public DescriptionKindSetting As genmTekiyou = genmTekiyou.DenpyoTekiyou
-    Public PaymentSummaryKind As genmTekiyou = genmTekiyou.DenpyoTekiyou
+    Public g_nUriTekiyou As genmTekiyou = genmTekiyou.TekiNm
+    Public DepositDescriptionMode As genmTekiyou = genmTekiyou.TekiNm
+    Public DescriptionKindSetting As genmTekiyou = genmTekiyou.TekiNm
+    Public PaymentSummaryKind As genmTekiyou = genmTekiyou.TekiNm
 
     Private m_Step_MakeWk As typStepInfo
     Private m_Step_SetKin As typStepInfo

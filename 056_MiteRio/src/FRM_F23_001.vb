@@ -182,7 +182,7 @@ Public Class FRM_F23_001
             SetNrmCtlProperty()
 
             ' -- ボタン、コントロールへのショートカット一括登録
-            If SetShortcutsAll(strErrMsg) <> FKNumDef.RETURN_OK Then
+            If SetShortcutsAll(strErrMsg) <> Com01Def.Com01Err.Ok Then
                 Exit Sub
             End If
 
@@ -191,7 +191,7 @@ Public Class FRM_F23_001
             m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
             ' ini ファイルから、ウィンドウの位置、大きさを復元する。
-            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = FKNumDef.RETURN_OK Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = Com01Def.Com01Err.Ok Then
                 ' The ini WindowState value holds the number of the FormWindowState value saved on
                 ' close. 1 (minimized) restores nothing, 2 maximizes, and any other number
                 ' restores position and size.
@@ -202,17 +202,17 @@ Public Class FRM_F23_001
                             Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
                         Case Else
                             '最小の場合、起動時に既定サイズで起動されるため、位置情報のみ復元するようにします。
-                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenLeft", strWk) = Com01Def.Com01Err.Ok Then
                                 If IsNumeric(strWk) Then Me.Left = CInt(strWk)
                             End If
-                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenTop", strWk) = Com01Def.Com01Err.Ok Then
                                 If IsNumeric(strWk) Then Me.Top = CInt(strWk)
                             End If
 
-                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = Com01Def.Com01Err.Ok Then
                                 If IsNumeric(strWk) Then Me.Width = CInt(strWk)
                             End If
-                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = FKNumDef.RETURN_OK Then
+                            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenHeight", strWk) = Com01Def.Com01Err.Ok Then
                                 If IsNumeric(strWk) Then Me.Height = CInt(strWk)
                             End If
                     End Select
@@ -269,7 +269,7 @@ Public Class FRM_F23_001
                 End If
             End With
             ' ini ファイルからSiwakeTxt_Dir を復元する。
-            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SiwakeTxt_Dir", strWk) = FKNumDef.RETURN_OK And strWk <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "SiwakeTxt_Dir", strWk) = Com01Def.Com01Err.Ok And strWk <> "" Then
                 m_sSiwakeTxt_Dir = strWk
             Else
                 m_sSiwakeTxt_Dir = FK01.gstrMyTmpDirNm
@@ -868,7 +868,7 @@ Public Class FRM_F23_001
             ' done.
             CtlDef.SetShortcuts(Me, Me.GcShortcut1, alActivSetCtls.ToArray, True)
 
-            intReturn = FKNumDef.RETURN_OK
+            intReturn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             'エラー処理を記述 
@@ -918,12 +918,12 @@ Public Class FRM_F23_001
                         .Enabled = True
                         .Visible = True
                     End With
-                    SetChildCtrlEnabled(pnlJoken, True)
+                    SetChildCtrlEnabled(CType(pnlJoken, Control), True)
                     With grpTenkiKbn
                         .Enabled = True
                         .Visible = True
                     End With
-                    SetChildCtrlEnabled(pnlTenkiKbn, True)
+                    SetChildCtrlEnabled(CType(pnlTenkiKbn, Control), True)
                     SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.CanUse)
                     SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
                     SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
@@ -938,12 +938,12 @@ Public Class FRM_F23_001
                         .Enabled = True
                         .Visible = True
                     End With
-                    SetChildCtrlEnabled(pnlJoken, False)
+                    SetChildCtrlEnabled(CType(pnlJoken, Control), False)
                     With grpTenkiKbn
                         .Enabled = True
                         .Visible = True
                     End With
-                    SetChildCtrlEnabled(pnlTenkiKbn, False)
+                    SetChildCtrlEnabled(CType(pnlTenkiKbn, Control), False)
                     SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
                     SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
                     SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
@@ -1075,7 +1075,7 @@ Public Class FRM_F23_001
                     DescriptionKindSetting = CType(rowData("TEKIYOU_SIR"), genmTekiyou)
                     PaymentSummaryKind = CType(rowData("TEKIYOU_SHA"), genmTekiyou)
 
-                    intReturn = FKNumDef.RETURN_OK
+                    intReturn = Com01Def.Com01Err.Ok
 
                 Case Com01Def.Com01Err.Inv
                     ' 9999 : レコードが存在しません
@@ -1155,13 +1155,13 @@ Public Class FRM_F23_001
 
             ' Exit Sub inside Try still runs Finally. That re-enables the form, focuses the
             ' control named by ErrCheck_Joken and shows any message.
-            If ErrCheck_Joken(ctl, strErrMsg) <> FKNumDef.RETURN_OK Then
+            If ErrCheck_Joken(ctl, strErrMsg) <> Com01Def.Com01Err.Ok Then
                 Exit Sub
             End If
 
             ' A cancelled save dialog returns 50 with no message, so the run just stops without an
             ' error box.
-            If InputFileName(g_sSiwakeTxt_FullPath) <> FKNumDef.RETURN_OK Then
+            If InputFileName(g_sSiwakeTxt_FullPath) <> Com01Def.Com01Err.Ok Then
                 Exit Sub
             End If
 
@@ -1221,7 +1221,7 @@ Public Class FRM_F23_001
             ' Make Siwake Proc
             '----------------------------------------
             m_sSyoriTime = FK01.gcnnMain.GetSvrTime(False)
-            If SiwakeProc(Me, m_sSyoriTime, strErrMsg) <> FKNumDef.RETURN_OK Then
+            If SiwakeProc(Me, m_sSyoriTime, strErrMsg) <> Com01Def.Com01Err.Ok Then
                 Exit Sub
             End If
             ' 本画面を前面に表示します
@@ -1358,7 +1358,7 @@ Public Class FRM_F23_001
                 PO_ErrMsg = "転記種類が全て「出力なし」になっています。"
                 Exit Try
             Else
-                intReturn = FKNumDef.RETURN_OK
+                intReturn = Com01Def.Com01Err.Ok
 
             End If
 
@@ -1397,7 +1397,7 @@ Public Class FRM_F23_001
 
             strDirPath = m_sSiwakeTxt_Dir
             ' A trailing backslash is added so the folder and file name join correctly.
-            If Right(strDirPath, 1) <> "\" Then
+            If Strings.Right(strDirPath, 1) <> "\" Then
                 strDirPath = strDirPath & "\"
             End If
             ' The default name is the file title, an underscore, and the server time in invariant
@@ -1438,7 +1438,7 @@ Public Class FRM_F23_001
             m_sSiwakeTxt_Dir = strDirPath
 
             ' 戻り値の設定
-            intStRet = FKNumDef.RETURN_OK
+            intStRet = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             'エラー処理を記述 
@@ -1488,7 +1488,7 @@ Public Class FRM_F23_001
                 Next
             End With
 
-            If ReportOut(strErrMsg) <> FKNumDef.RETURN_OK Then
+            If ReportOut(strErrMsg) <> Com01Def.Com01Err.Ok Then
                 Exit Sub
             End If
             ' Set only after ReportOut succeeds. A cancelled or failed print still triggers the
@@ -1544,7 +1544,7 @@ Public Class FRM_F23_001
 
             ' The template is named from the program ID and name (see m_ExcelTemplateNm). The
             ' check list cannot be built when that file is missing from the Excel folder.
-            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> FKNumDef.RETURN_OK Then
+            If Com05.Com05_CheckFileExist(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "デザインファイルがありません" & ControlChars.CrLf _
                     & "(" & FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm & ")"
                 Exit Try
@@ -1589,7 +1589,7 @@ Public Class FRM_F23_001
                     End If
 
                     ' Excelに仕訳データを書込む
-                    If ReportOut_SetOneLine(g_SiwakeByKessan(intParentWk).Siwake(intRecWk), intWk, PO_ErrMsg) <> FKNumDef.RETURN_OK Then
+                    If ReportOut_SetOneLine(g_SiwakeByKessan(intParentWk).Siwake(intRecWk), intWk, PO_ErrMsg) <> Com01Def.Com01Err.Ok Then
                         Exit Try
                     End If
 
@@ -1625,7 +1625,7 @@ Public Class FRM_F23_001
             frmPB.Close()
             frmPB = Nothing
 
-            intReturn = FKNumDef.RETURN_OK
+            intReturn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -1755,7 +1755,7 @@ Public Class FRM_F23_001
                 .Cell("**付箋文字", 0, PI_RowPosGap).Value = strWk
             End With
 
-            intReturn = FKNumDef.RETURN_OK
+            intReturn = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             'エラー処理を記述 

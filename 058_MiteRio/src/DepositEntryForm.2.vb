@@ -511,7 +511,7 @@ Partial Public Class DepositEntryForm
             FK01_WriteOpeLog("終了", "")
 
             '参照クラスの終了(IF0である程度共通で考えて起きたい..個別で起きてるものを含め)
-            DepositLookup.EndSansyo()
+            FK03Nyk.EndSansyo()
 
             'サイズ記憶
             Call Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(Me.WindowState))

@@ -106,7 +106,7 @@ Partial Public Class DepositEntryForm
 
     '伝票No[KeyDown]
     Private Sub txtDenNo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDenNo.KeyDown
-        Dim dt As New List(Of DepositLookup.gtypFK03Nyk)()
+        Dim dt As New List(Of FK03Nyk.gtypFK03Nyk)()
         Dim nRtn As Integer
 
         Select Case e.KeyCode
@@ -122,7 +122,7 @@ Partial Public Class DepositEntryForm
 
                         '伝票No=""なら［検索(F4)］をKICKする
                         If Trim(txtDenNo.Text) = "" Then
-                            nRtn = DepositLookup.ShowSansyo(Me, dt, False, False, DepositLookup.genmFK03NykInitialCond_LogData.OutOfUse)
+                            nRtn = FK03Nyk.ShowSansyo(Me, dt, False, False, FK03Nyk.genmFK03NykInitialCond_LogData.OutOfUse)
                             ' Called after every lookup, whether or not a slip was picked.
                             FK01.FK01_FncToTopGamen(Me.Handle, "")
                             If nRtn = 0 Then
@@ -171,7 +171,7 @@ Partial Public Class DepositEntryForm
                 If txtDenNo.ReadOnly Then Exit Sub
 
                 e.Handled = True
-                nRtn = DepositLookup.ShowSansyo(Me, dt, False, False, DepositLookup.genmFK03NykInitialCond_LogData.OutOfUse)
+                nRtn = FK03Nyk.ShowSansyo(Me, dt, False, False, FK03Nyk.genmFK03NykInitialCond_LogData.OutOfUse)
                 FK01.FK01_FncToTopGamen(Me.Handle, "")
                 If nRtn = 0 Then
                     txtDenNo.Text = dt(0).DEN_NO

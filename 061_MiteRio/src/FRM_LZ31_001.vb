@@ -634,7 +634,7 @@ Public Class FRM_LZ31_001
                     .Columns(enmCol.LotRenban).Visible = True
                 End If
 
-                If m_Joken.Tyohyo = TyohyoSyu.TanaMae Then
+                If m_Joken.Tyohyo = TyohyoSyu.TanaMaeList Then
                     .Columns(enmCol.Z_Sur).Visible = False
                     .Columns(enmCol.Sai_Sur).Visible = False
                     .Columns(enmCol.Z_Jur).Visible = False
@@ -893,14 +893,14 @@ Public Class FRM_LZ31_001
 
             If m_Joken.LotFl = genmLotFl.Lot Then
                 Select Case m_Joken.Tyohyo
-                    Case TyohyoSyu.TanaMae
+                    Case TyohyoSyu.TanaMaeList
                         FK01_WriteOpeLog("印刷", "棚卸前リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Lot.Text)
                     Case TyohyoSyu.TanaList
                         FK01_WriteOpeLog("印刷", "棚卸リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Lot.Text)
                 End Select
             Else
                 Select Case m_Joken.Tyohyo
-                    Case TyohyoSyu.TanaMae
+                    Case TyohyoSyu.TanaMaeList
                         FK01_WriteOpeLog("印刷", "棚卸前リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Normal.Text)
                     Case TyohyoSyu.TanaList
                         FK01_WriteOpeLog("印刷", "棚卸リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Normal.Text)
@@ -977,14 +977,14 @@ Public Class FRM_LZ31_001
             Dim strSheetNM As String
             If m_Joken.LotFl = genmLotFl.Lot Then
                 Select Case m_Joken.Tyohyo
-                    Case TyohyoSyu.TanaMae
+                    Case TyohyoSyu.TanaMaeList
                         FK01_WriteOpeLog("エクセル", "棚卸前リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Lot.Text)
                     Case TyohyoSyu.TanaList
                         FK01_WriteOpeLog("エクセル", "棚卸リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Lot.Text)
                 End Select
             Else
                 Select Case m_Joken.Tyohyo
-                    Case TyohyoSyu.TanaMae
+                    Case TyohyoSyu.TanaMaeList
                         FK01_WriteOpeLog("エクセル", "棚卸前リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Normal.Text)
                     Case TyohyoSyu.TanaList
                         FK01_WriteOpeLog("エクセル", "棚卸リスト, " & "倉庫コード: " & m_Joken.SoukoCd & ", 棚卸日: " & m_Joken.TanaYmd & ", LOT区分: " & radLotFl_Normal.Text)
@@ -1116,7 +1116,7 @@ Public Class FRM_LZ31_001
             End If
 
             '帳票の種類とLOT区分で変わる項目
-            If m_Joken.Tyohyo = TyohyoSyu.TanaMae Then
+            If m_Joken.Tyohyo = TyohyoSyu.TanaMaeList Then
                 If m_Joken.LotFl = genmLotFl.Lot Then
                     m_Design_ShtNm = C_XLS_SHEET_NM_TANAMAE_LOT
                     m_Design_Cols = C_DSN_COLS_TANAMAE_LOT

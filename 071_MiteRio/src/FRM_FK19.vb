@@ -7,6 +7,7 @@ Imports MiteRio.CLS_M52_Hin
 ''' registers the checked ones in one pass.
 ''' </summary>
 Public Class FRM_FK19
+    Private m_clsHin As New CLS_M52_Hin(FK01.gcnnMain)  'M52_HIN(倉庫別商品)用CLS
 
     '*******************************************************************************
     ' 機能      : 倉庫を選択して、そこに未登録の在庫管理が必要な商品を一括登録する

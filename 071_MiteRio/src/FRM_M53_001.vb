@@ -23,6 +23,8 @@ Public Class FRM_M53_001
     ''' Filled by bgWorkerHyoji_DoWork and read only in its completion handler.
     ''' </summary>
     Private m_zanData As List(Of CLS_M52_Hin.gtypSoukoHin)
+    Private m_clsHin As CLS_M52_Hin                     'M52_HIN(倉庫別商品)用CLS
+    Private m_clsSouko As CLS_M50_Souko                 'M50_SOUKO用CLS
     Private m_curRow As Integer
     Private m_curCol As Integer
     Private m_curEditor As Control

@@ -19,6 +19,7 @@ Public Class FRM_M53_002
     ''' closes it in its own Finally block.
     ''' </summary>
     Private m_frmSyori As FRM_COM09_001 = Nothing
+    Private m_clsHin As New CLS_M52_Hin(FK01.gcnnMain)  'M52_HIN(倉庫別商品)用CLS
 
     '****************************************************************************
     '*  機能：フォームロード処理
@@ -40,8 +41,8 @@ Public Class FRM_M53_002
             btnText.Enabled = True
 
             'フォームロード情報属性取得（Excelがインストールされているか判定要）
-            m_ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
-            ' GetTypeFromProgID returns Nothing for an unregistered ProgID instead of throwing.
+            m_ExcelType = System.Type.GetType("Excel.Application, Excel")
+            ' Type.GetType returns Nothing when the Excel class cannot be found, instead of throwing.
             ' Text output stays available in that case.
             If m_ExcelType Is Nothing Then
                 btnExcel.Enabled = False
@@ -358,7 +359,7 @@ Public Class FRM_M53_002
             '//////////////////////////////////////////////////
             dsData = New DataSet
             Dim intDSRet As Integer
-            With MDL_M50_Main.m_clsHin
+            With m_clsHin
                 intDSRet = .GetSoukoHin(txtHinCdFrom.Text, txtHinCdTo.Text, txtSoukoCd.Text, dsData, strIniHin, PO_ErrMsg)
             End With
             ' A negative result keeps whatever message the call placed in PO_ErrMsg. A result of
@@ -543,7 +544,7 @@ Public Class FRM_M53_002
             '//////////////////////////////////////////////////
             dsData = New DataSet
             Dim intDSRet As Integer
-            With MDL_M50_Main.m_clsHin
+            With m_clsHin
                 intDSRet = .GetSoukoHin(txtHinCdFrom.Text, txtHinCdTo.Text, txtSoukoCd.Text, dsData, strIniHin, PO_ErrMsg)
             End With
             Select Case intDSRet

@@ -2,6 +2,8 @@ Imports System.IO
 Imports System.Text
 
 Public Class FRM_M53_003
+    Private m_clsHin As New CLS_M52_Hin(FK01.gcnnMain)  'M52_HIN(倉庫別商品)用CLS
+    Private m_clsSouko As New CLS_M50_Souko(FK01.gcnnMain) 'M50_SOUKO用CLS
     Private m_ExcelType As Type = Nothing
     Private m_RyoMax As Decimal
     Private m_hinDs As DataSet

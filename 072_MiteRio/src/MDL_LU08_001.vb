@@ -340,16 +340,16 @@ Module MDL_LU08_001
             End Select
 
             s.AppendLine(" WHERE ")
-            s.AppendLine(" H.KEIJO_FL = " & CInt(NumKeijo.Keijo) & " AND ")
+            s.AppendLine(" H.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND ")
             s.AppendLine(MakeDenkuSql_Uri(PI_DataType))
             ' All adds no GENKAKE_FL condition.
             Select Case m_Joken.Torihiki
                 Case enmJokenTorihiki.Kake
-                    s.AppendLine(" H.GENKAKE_FL = " & CInt(NumGenkake.Kake) & " AND ")
+                    s.AppendLine(" H.GENKAKE_FL = " & CInt(FKDef.genmGenKakeFl.Kake) & " AND ")
                 Case enmJokenTorihiki.Cash
-                    s.AppendLine(" H.GENKAKE_FL = " & CInt(NumGenkake.Kogitte) & " AND ")
+                    s.AppendLine(" H.GENKAKE_FL = " & CInt(FKDef.genmGenKakeFl.Cash) & " AND ")
                 Case enmJokenTorihiki.Mae
-                    s.AppendLine(" H.GENKAKE_FL = " & CInt(NumGenkake.Mae) & " AND ")
+                    s.AppendLine(" H.GENKAKE_FL = " & CInt(FKDef.genmGenKakeFl.Mae) & " AND ")
             End Select
             ' Every fragment here and from MakeDenkuSql ends in " AND ", and the company condition
             ' that follows closes the chain. Any new condition must keep that trailing AND.
@@ -572,13 +572,13 @@ Module MDL_LU08_001
             s.AppendLine(MakeDenkuSql_Nyk(PI_DataType))
             Select Case m_Joken.Torihiki
                 Case enmJokenTorihiki.Kake
-                    s.AppendLine(" (H.NYUDEN_SYU_FL = " & CInt(NumNyudenSyu.today_nyuudenn) & " OR " & " H.NYUDEN_SYU_FL = " & CInt(NumNyudenSyu.today_toori_kakeuti) & ") AND ")
+                    s.AppendLine(" (H.NYUDEN_SYU_FL = " & CInt(FKDef.genmNyuShaDenSyuFl.Normal) & " OR " & " H.NYUDEN_SYU_FL = " & CInt(FKDef.genmNyuShaDenSyuFl.MaeFuri) & ") AND ")
                 Case enmJokenTorihiki.Cash
                     s.AppendLine(" H.NYUDEN_SYU_FL = 9999 AND ")
                 Case enmJokenTorihiki.Mae
-                    s.AppendLine(" (H.NYUDEN_SYU_FL = " & CInt(NumNyudenSyu.asita_nyuuden) & " OR " & " H.NYUDEN_SYU_FL = " & CInt(NumNyudenSyu.today_toori_kakeuti) & ") AND ")
+                    s.AppendLine(" (H.NYUDEN_SYU_FL = " & CInt(FKDef.genmNyuShaDenSyuFl.Maeuke) & " OR " & " H.NYUDEN_SYU_FL = " & CInt(FKDef.genmNyuShaDenSyuFl.MaeFuri) & ") AND ")
                 Case Else
-                    s.AppendLine(" H.NYUDEN_SYU_FL <> " & CInt(NumNyudenSyu.today_toori_kakeuti) & " AND ")
+                    s.AppendLine(" H.NYUDEN_SYU_FL <> " & CInt(FKDef.genmNyuShaDenSyuFl.MaeFuri) & " AND ")
             End Select
             s.AppendLine(SubCreateSQL_WHERE("入金"))
             s.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")

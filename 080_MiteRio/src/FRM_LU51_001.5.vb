@@ -14,16 +14,6 @@ Partial Public Class FRM_LU51_001
 
     '書式定数
 
-    '起動するPGのPGID
-    ''' <summary>
-    ''' Each PG ID is paired with its executable. The ID is used for the start check, the entry
-    ''' registration and the C14_ACTIVE_PG lookup; the executable name is used to build the path.
-    ''' </summary>
-    Private Const C_JYU_EXENAME As String = "FkHb_D06.exe"
-    Private Const C_URI_EXENAME As String = "FkHb_D11.exe"
-    Private Const C_SIR_EXENAME As String = "FkHb_D31.exe"
-    Private Const C_NSK_EXENAME As String = "FkHb_D41.exe"
-    Private Const C_PRD_EXENAME As String = "FkHb_D61.exe"
 
     '一覧データのカラム数
 
@@ -72,7 +62,7 @@ Partial Public Class FRM_LU51_001
             End If
 
             If drsWork.Length = 0 Then
-                Return S_NORMAL
+                Return RTN_OK
             End If
 
             '開始行数を設定する（スプレッド１行目は見出し行のため)
@@ -147,7 +137,7 @@ Partial Public Class FRM_LU51_001
             If nRowCount_New < 0 Then nRowCount_New = 0
 
             ' Returns the number of rows added, never negative. On an exception the function value
-            ' stays -255. When no rows match, S_NORMAL is returned and no rows are added.
+            ' stays -255. When no rows match, RTN_OK is returned and no rows are added.
             Return nRowCount_New
         Catch ex As Exception
             ' Building the message is enough to report the error: the Finally block shows any
@@ -229,7 +219,7 @@ Partial Public Class FRM_LU51_001
 
             vSpsMain = Nothing
 
-            Return S_NORMAL
+            Return RTN_OK
         Catch ex As Exception
             wstrErrMsg = ex.Message & vbNewLine & vbNewLine & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString & vbNewLine & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name
         Finally
@@ -279,7 +269,7 @@ Partial Public Class FRM_LU51_001
 
             vSpsMain = Nothing
 
-            Return S_NORMAL
+            Return RTN_OK
         Catch ex As Exception
             wstrErrMsg = ex.Message & vbNewLine & vbNewLine & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString & vbNewLine & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name
         Finally
@@ -535,7 +525,7 @@ Partial Public Class FRM_LU51_001
             'まず起動チェックを行う
             vRet = FK01_FncCheckHyojiPG(pgId, vHandle, wstrErrMsg)
 
-            If vRet < S_NORMAL Then
+            If vRet < RTN_OK Then
                 Exit Sub
             End If
             ' 15 means the target program is already shown on this terminal.
@@ -552,7 +542,7 @@ Partial Public Class FRM_LU51_001
 
             ' A positive result means another terminal holds the program; strSyuseiKey then names
             ' what it is running.
-            If vRet <> S_NORMAL Then
+            If vRet <> RTN_OK Then
                 If vRet > 0 Then
                     wstrErrMsg = "他の端末で 『" & strSyuseiKey & "』 が起動されているため、" & vbNewLine _
                                & "この端末で 『" & strPgName & "』 を起動することはできません。"
@@ -576,7 +566,7 @@ Partial Public Class FRM_LU51_001
                 Thread.Sleep(100)
                 vRet = ReadPgHandle(pgId, wstrErrMsg)
                 Select Case vRet
-                    Case S_NORMAL
+                    Case RTN_OK
                         Exit Do
                     Case 15
                         '見つからない場合　５秒権待つ
@@ -654,8 +644,8 @@ Partial Public Class FRM_LU51_001
                 Return 15
             End If
 
-            ' S_NORMAL tells the caller the program has registered itself.
-            Return S_NORMAL
+            ' RTN_OK tells the caller the program has registered itself.
+            Return RTN_OK
         Catch ex As Exception
             PO_ErrMsg = ex.Message & vbNewLine & vbNewLine & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString & vbNewLine & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name
         Finally

@@ -429,9 +429,9 @@ Module MDL_LZ14_001
 		L_sb.AppendLine(" DN.DENKU_CD = 'A10' AND DN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
 		L_sb.AppendLine("WHERE")
-		' Only headers whose PRD_STATE equals ePrd_State.Ques count. The enum value goes into the
+		' Only headers whose PRD_STATE equals genmPrdState.Finish count. The enum value goes into the
 		' SQL as its number.
-		L_sb.AppendLine(" H.PRD_STATE = " & FKDef.ePrd_State.Ques & " AND ")
+		L_sb.AppendLine(" H.PRD_STATE = " & FKDef.genmPrdState.Finish & " AND ")
 		L_sb.AppendLine(" H.LOT_RENBAN <> 0 AND ")
 		L_sb.AppendLine(" (H.END_YMD BETWEEN '" & Replace(m_Joken.KikanFr, "'", "''") & "' AND '" & Replace(m_Joken.KikanTo, "'", "''") & "') AND")
 		'-------倉庫
@@ -547,9 +547,9 @@ Module MDL_LZ14_001
 						" DN.KAISYA_CD = '" & gstrKaiCd & "' ")
 
 		L_sb.AppendLine("WHERE")
-		' Any PRD_STATE at or above ePrd_State.Gen counts here, while the finished-goods branch
-		' takes only ePrd_State.Ques.
-		L_sb.AppendLine(" H.PRD_STATE >= " & FKDef.ePrd_State.Gen & " AND ")
+		' Any PRD_STATE at or above genmPrdState.Start counts here, while the finished-goods branch
+		' takes only genmPrdState.Finish.
+		L_sb.AppendLine(" H.PRD_STATE >= " & FKDef.genmPrdState.Start & " AND ")
 		L_sb.AppendLine(" B.LOT_RENBAN <> 0 AND ")
 		L_sb.AppendLine(" (H.START_YMD BETWEEN '" & Replace(m_Joken.KikanFr, "'", "''") & "' AND '" & Replace(m_Joken.KikanTo, "'", "''") & "') AND")
 

@@ -766,7 +766,7 @@ Public Class FRM_M55_001
                             ' supplier's rounding flag. For example, 1000 at a rate of 10 gives
                             ' 1000 × 110 / 100 = 1100. The rate is an Integer percentage, and
                             ' editing the tax-included price never changes the tax-excluded one.
-                            decKomi = FK01_RoundDecimal(decTmp * (100 + zeiritu) / 100, gKetaTANKA_SYOSU_DISP, m_clsSirTnk.m_sirKNG_HSU_FL)
+                            decKomi = FK01_RoundDecimal(decTmp * (100 + zeiritu) / 100, gKetaTANKA_SYOSU_DISP, m_clsSirTnk.RoundingMode)
                             .Cells(m_curRow, enmCol.SirTnkKomi).Value = decKomi
                         Case Else
                             'NOP
@@ -1686,7 +1686,7 @@ STP_END:
             End If
 
             'トランザクションの開始
-            If m_clsSirTnk.m_Com01.BeginTrans() <> 0 Then
+            If m_clsSirTnk.Database.BeginTrans() <> 0 Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 Exit Try
             End If
@@ -1725,7 +1725,7 @@ STP_END:
             Next
 
             'トランザクションのコミット
-            Call m_clsSirTnk.m_Com01.Commit()
+            Call m_clsSirTnk.Database.Commit()
             blnTransStart = False
             intRtn = 0
         Catch ex As Exception
@@ -1734,7 +1734,7 @@ STP_END:
                       & New StackTrace().GetFrame(0).GetMethod().Name
         Finally
             If intRtn <> 0 And blnTransStart = True Then
-                Call m_clsSirTnk.m_Com01.RollBack()                         ' ロールバック
+                Call m_clsSirTnk.Database.RollBack()                         ' ロールバック
                 blnTransStart = False
             End If
         End Try
@@ -2081,7 +2081,7 @@ STP_END:
             ' change each time a supplier code is validated.
             m_clsSirTnk.m_sirTKA_KAKE_RATE = m_clsSirsk.myData.TKA_KAKE_RATE
             m_clsSirTnk.m_sirTKA_SYURUI = m_clsSirsk.myData.TKA_SYURUI
-            m_clsSirTnk.m_sirKNG_HSU_FL = m_clsSirsk.myData.KNG_HSU_FL
+            m_clsSirTnk.RoundingMode = m_clsSirsk.myData.KNG_HSU_FL
 
         Catch ex As Exception
             strErr = ex.Message & vbCrLf & vbCrLf _

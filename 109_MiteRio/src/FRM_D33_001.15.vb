@@ -18,7 +18,7 @@ Partial Public Class FRM_D33_001
     '-- 入力モード --
 
     ''' <summary>
-    ''' Validates the whole entry before saving. Returns C_ERR_NONE, or C_ERROR with the control,
+    ''' Validates the whole entry before saving. Returns C_NORMAL, or C_ERROR with the control,
     ''' grid cell and message to show. Several checks ask the user to confirm, and answering No
     ''' returns C_ERROR with an empty message.
     ''' </summary>
@@ -169,9 +169,9 @@ Partial Public Class FRM_D33_001
             ElseIf txtSimeYmd.Text < txtDenYmd.Text Then
                 PO_FocusCtl = txtSimeYmd : PO_ErrMsg = "支払締日には仕入日以降の日付を入力して下さい。" : GoTo PROC_EXIT
             Else
-                ' Any result other than C_ERR_NONE keeps the message set by FK01_CheckSimeYmd.
+                ' Any result other than C_NORMAL keeps the message set by FK01_CheckSimeYmd.
                 g_intRet = FK01_CheckSimeYmd(txtSimeYmd.Text, m_SimeYmdChkArgs, m_sKaisyuCd, "", PO_ErrMsg)
-                If g_intRet <> C_ERR_NONE Then
+                If g_intRet <> C_NORMAL Then
                     PO_FocusCtl = txtSimeYmd : GoTo PROC_EXIT
                 End If
             End If
@@ -396,7 +396,7 @@ Partial Public Class FRM_D33_001
 
             PO_ErrMsg = ""
             ' This is reached only when every check passes or every prompt was answered Yes.
-            rtn = C_ERR_NONE
+            rtn = C_NORMAL
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message carries the exception text plus this class
@@ -416,7 +416,7 @@ PROC_EXIT:
     ''' 入力内容を明細行オブジェクトへ設定
     ''' </summary>
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
-    ''' <returns>C_ERR_NONE   : 正常
+    ''' <returns>C_NORMAL   : 正常
     ''' C_ERROR      : エラー
     ''' </returns>
     Private Function UpdateBdList(ByRef PO_ErrMsg As String) As Integer
@@ -602,7 +602,7 @@ PROC_EXIT:
                 End If
             Next
 
-            rtn = C_ERR_NONE
+            rtn = C_NORMAL
             Return rtn
 
         Catch ex As Exception

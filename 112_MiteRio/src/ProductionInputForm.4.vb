@@ -21,7 +21,7 @@ Partial Public Class ProductionInputForm
     Private Sub txtDenNo_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDenNo.KeyDown
 
         '伝票番号照会用
-        Dim typFK03PrdSansyoRec As New List(Of FK03Prd.gtypFK03Prd)
+        Dim typFK03PrdSansyoRec As New List(Of FK03Prd.ProductionRecord)
         Dim intRtn As Integer           '関数戻り値
 
         Select Case e.KeyCode

@@ -497,13 +497,13 @@ PROC_EXIT:
         Try
             Dim w_txt As Ctl_GcColorText = CType(sender, Ctl_GcColorText)
             If w_txt.ReadOnly = True Then : Exit Sub : End If
-            Dim wtypPRDInfo As New List(Of ProductionLookup.ProductionRecord)
+            Dim wtypPRDInfo As New List(Of FK03Prd.ProductionRecord)
 
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
 
                     e.Handled = True                                    'After I/F でSpaceが入力される対応
-                    w_cnt = ProductionLookup.ShowSansyo(Me, wtypPRDInfo, False, False, ProductionLookup.genmFK03PrdInitialCond_LogData.OutOfUse, "", False)
+                    w_cnt = FK03Prd.ShowSansyo(Me, wtypPRDInfo, False, False, FK03Prd.genmFK03PrdInitialCond_LogData.OutOfUse, "", False)
                     If (w_cnt = 0) Then
                         w_txt.Text = wtypPRDInfo(0).DEN_NO
                     End If

@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Text
 Imports System.Globalization
 
-Public Module ProductionLookup
+Public Module FK03Prd
 	Private Const C_MODULE_NAME As String = "FK03Prd"
 	Public m_SansyoForm As ProductionSearchForm
 	Public m_SansyoInfo As gtypFK03PrdInfo

@@ -34,7 +34,7 @@ Partial Public Class ProductionSearchForm
     Dim m_sIniSectionNm As String = ""
     Dim m_sBgErrMsg As String = ""
 
-    Public Sub New(ByVal PI_InitialCond As ProductionLookup.gtypFK03PrdInitialCond)
+    Public Sub New(ByVal PI_InitialCond As FK03Prd.gtypFK03PrdInitialCond)
 
         '   この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
@@ -112,7 +112,7 @@ Partial Public Class ProductionSearchForm
                     ' Each column's DataField is the name of the matching colIdx_FK03Prd member.
                     ' The enum order must match the 12 grid columns, and ColumnCount and the loop
                     ' bound must change together.
-                    .Columns(nFld).DataField = CType(nFld, ProductionLookup.colIdx_FK03Prd).ToString
+                    .Columns(nFld).DataField = CType(nFld, FK03Prd.colIdx_FK03Prd).ToString
                     '金額関連セルの書式設定
                     If nFld = 7 Then
                         ' The cast throws unless column 7 (and column 8 below) already has a
@@ -344,7 +344,7 @@ Partial Public Class ProductionSearchForm
             Case CloseReason.WindowsShutDown, CloseReason.MdiFormClosing, CloseReason.TaskManagerClosing, CloseReason.FormOwnerClosing
                 '処理無し
             Case Else
-                If Not ProductionLookup.m_SansyoInfo.LetFormClose Then
+                If Not FK03Prd.m_SansyoInfo.LetFormClose Then
                     With spd1_Main
 
                         If m_InitialCond.CanMultiSelect Then

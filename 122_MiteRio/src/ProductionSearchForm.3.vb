@@ -191,7 +191,7 @@ Partial Public Class ProductionSearchForm
                     If .Visible Then
                         ' The INI key uses the enum member name, e.g. "ColWidth_" plus the name
                         ' for index 3. Renaming a member orphans its saved width.
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, ProductionLookup.colIdx_FK03Prd).ToString, strColWidth) = 0 Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, FK03Prd.colIdx_FK03Prd).ToString, strColWidth) = 0 Then
                             ' Non-numeric or sub-5 values keep the designer width. A numeric value
                             ' too large for Integer makes CInt throw and ends the loop through the
                             ' Catch.
@@ -226,7 +226,7 @@ Partial Public Class ProductionSearchForm
         For lngColIdx As Integer = 0 To 11
             ' All twelve widths are saved, hidden ones too. There is no Try, so an INI write
             ' failure goes to the caller.
-            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, ProductionLookup.colIdx_FK03Prd).ToString,
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, FK03Prd.colIdx_FK03Prd).ToString,
                              CStr(spd1_Main.Columns(lngColIdx).Width))
         Next
 
@@ -294,7 +294,7 @@ Partial Public Class ProductionSearchForm
             Me.txtLastChgYmd_Fr.Text = ""
 
 
-            If m_InitialCond.Default_LogData = ProductionLookup.genmFK03PrdInitialCond_LogData.Include Then
+            If m_InitialCond.Default_LogData = FK03Prd.genmFK03PrdInitialCond_LogData.Include Then
                 Me.radLogData_Include.Checked = True
             Else
                 Me.radLogData_Declude.Checked = True
@@ -561,9 +561,9 @@ Partial Public Class ProductionSearchForm
             '''''''''''''''''''''''''''''''''''''''''''''''''
             '        Struct格納
             '''''''''''''''''''''''''''''''''''''''''''''''''
-            Call ProductionLookup.m_JokenFk03Prd.Initialize()
+            Call FK03Prd.m_JokenFk03Prd.Initialize()
 
-            With ProductionLookup.m_JokenFk03Prd
+            With FK03Prd.m_JokenFk03Prd
 
                 .DEN_NO_from = Me.txtDenNo_Fr.Text
                 .DEN_NO_to = Me.txtDenNo_To.Text
@@ -624,11 +624,11 @@ Partial Public Class ProductionSearchForm
                 ' ソートセット
                 '------------------------------------------------------------
                 If Me.radSortField_DenYmd.Checked Then
-                    .SortField = ProductionLookup.genmFK03PrdSort.DEN_YMD
+                    .SortField = FK03Prd.genmFK03PrdSort.DEN_YMD
                 ElseIf Me.radSortField_ChgYmd.Checked Then
-                    .SortField = ProductionLookup.genmFK03PrdSort.CHG_YMD
+                    .SortField = FK03Prd.genmFK03PrdSort.CHG_YMD
                 Else
-                    .SortField = ProductionLookup.genmFK03PrdSort.DEN_NO
+                    .SortField = FK03Prd.genmFK03PrdSort.DEN_NO
                 End If
 
                 If Me.radSortOrder_Desc.Checked Then
@@ -688,7 +688,7 @@ Partial Public Class ProductionSearchForm
                 '------------------------------------------------------------
                 ' ＳＱＬ作成
                 '------------------------------------------------------------
-                If ProductionLookup.MakeSqlRead_FK03Prd(m_sSql, strErrMsg) <> 0 Then
+                If FK03Prd.MakeSqlRead_FK03Prd(m_sSql, strErrMsg) <> 0 Then
                     Exit Sub
                 End If
             End If
@@ -811,13 +811,13 @@ Partial Public Class ProductionSearchForm
     Private Sub SelectData()
 
         Dim strErrMsg As String = ""
-        Dim sgtSelRow As ProductionLookup.ProductionRecord = Nothing
+        Dim sgtSelRow As FK03Prd.ProductionRecord = Nothing
 
         Try
             '-----------------------------------------------------------------------
             ' リストクリア
             '-----------------------------------------------------------------------
-            ProductionLookup.m_SansyoInfo.SelLst.Clear()
+            FK03Prd.m_SansyoInfo.SelLst.Clear()
 
             ' SelLst was cleared above, so an early Exit Sub returns an empty list and leaves
             ' IsSelected untouched.
@@ -846,9 +846,9 @@ Partial Public Class ProductionSearchForm
                     ' DataTable's row order one to one. Overlapping ranges add the same row more
                     ' than once.
                     For iRow As Integer = objSelRng_Nth.Row To objSelRng_Nth.Row + objSelRng_Nth.RowCount - 1
-                        Call ProductionLookup.SetToStruct(Me.m_ds.Tables(0).Rows(iRow), sgtSelRow)
+                        Call FK03Prd.SetToStruct(Me.m_ds.Tables(0).Rows(iRow), sgtSelRow)
 
-                        ProductionLookup.m_SansyoInfo.SelLst.Add(sgtSelRow)
+                        FK03Prd.m_SansyoInfo.SelLst.Add(sgtSelRow)
                     Next
                 Next
             Else
@@ -867,18 +867,18 @@ Partial Public Class ProductionSearchForm
                 End If
 
 
-                Call ProductionLookup.SetToStruct(Me.m_ds.Tables(0).Rows(Me.spd1_Main.ActiveRowIndex), sgtSelRow)
+                Call FK03Prd.SetToStruct(Me.m_ds.Tables(0).Rows(Me.spd1_Main.ActiveRowIndex), sgtSelRow)
 
-                ProductionLookup.m_SansyoInfo.SelLst.Add(sgtSelRow)
+                FK03Prd.m_SansyoInfo.SelLst.Add(sgtSelRow)
             End If
 
             ' The form closes only when at least one row was collected; otherwise it stays open
             ' with no result.
-            If ProductionLookup.m_SansyoInfo.SelLst.Count > 0 Then
+            If FK03Prd.m_SansyoInfo.SelLst.Count > 0 Then
                 '------------------------------------------------------------
                 ' 1件以上選択されていたら、画面で選択されたとみなす
                 '------------------------------------------------------------
-                ProductionLookup.m_SansyoInfo.IsSelected = True
+                FK03Prd.m_SansyoInfo.IsSelected = True
                 Me.Close()
             End If
 

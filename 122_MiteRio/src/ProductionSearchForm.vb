@@ -74,7 +74,7 @@ Partial Public Class ProductionSearchForm
     Private Const C_PRDDSP_PGID As String = "D61S"
     Private Const C_PRDDSP_EXENAME As String = "FkHb_D61S.exe"
 
-    Private m_InitialCond As ProductionLookup.gtypFK03PrdInitialCond
+    Private m_InitialCond As FK03Prd.gtypFK03PrdInitialCond
 
     '「抽出条件2」の[抽出オプション(あり)]表示時のサイズ
     '「抽出条件2」の[抽出オプション(非表示)]表示時のサイズ

@@ -85,14 +85,14 @@ Partial Public Class LedgerSearchForm
             ' A read-only field never opens the lookup.
             If txtDenNo.ReadOnly = True Then Exit Try
 
-            Dim udtFK03Sha_ReturnGamen As New List(Of PaymentSlipSearch.PaymentSlipRow)
+            Dim udtFK03Sha_ReturnGamen As New List(Of FK03Sha.PaymentSlipRow)
 
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
                     ' Marked handled so the Space key is not typed into the field.
                     e.Handled = True
-                    If PaymentSlipSearch.ShowSansyo(Me, udtFK03Sha_ReturnGamen, False, False, _
-                            PaymentSlipSearch.genmFK03ShaInitialCond_LogData.OutOfUse) = 0 Then
+                    If FK03Sha.ShowSansyo(Me, udtFK03Sha_ReturnGamen, False, False, _
+                            FK03Sha.genmFK03ShaInitialCond_LogData.OutOfUse) = 0 Then
 
                         ' Only the first returned row is used; any further rows are ignored.
                         txtDenNo.Text = CStr(udtFK03Sha_ReturnGamen(0).SlipNo)

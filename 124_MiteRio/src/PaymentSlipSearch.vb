@@ -1,6 +1,6 @@
 Option Explicit On
 
-Public Module PaymentSlipSearch
+Public Module FK03Sha
     Private Const C_MODULE_NAME As String = "FK03Sha"
 
 

@@ -31,7 +31,7 @@ Partial Public Class PaymentSlipSearchForm
 #Region " イベントプロシージャ "
 #Region " ローカルイベントハンドラー "
 
-    Public Sub New(ByVal PI_InitialCond As PaymentSlipSearch.gtypFK03ShaInitialCond)
+    Public Sub New(ByVal PI_InitialCond As FK03Sha.gtypFK03ShaInitialCond)
         InitializeComponent()
 
         Dim sErrMsg As String = ""
@@ -106,7 +106,7 @@ Partial Public Class PaymentSlipSearchForm
                     ' Each column binds to the member name of colIdx_FK03Sha with the same index.
                     ' The result set's column names must match those enum names, and column i must
                     ' stay enum value i.
-                    .Columns(i).DataField = CType(i, PaymentSlipSearch.colIdx_FK03Sha).ToString()
+                    .Columns(i).DataField = CType(i, FK03Sha.colIdx_FK03Sha).ToString()
                 Next
                 ' The grid starts empty; only a search fills it.
                 .DataSource = Nothing
@@ -358,7 +358,7 @@ Partial Public Class PaymentSlipSearchForm
                 ' A user close is cancelled and the form is only hidden, so the instance keeps its
                 ' query and result set for the next show. The remembered row index is stored in
                 ' m_nSelectRowIdx first.
-                If PaymentSlipSearch.m_SansyoInfo.LetFormClose = False Then
+                If FK03Sha.m_SansyoInfo.LetFormClose = False Then
                     'ユーザー時クローズは隠すのみ
                     With spd1_Main
                         '行番号保存

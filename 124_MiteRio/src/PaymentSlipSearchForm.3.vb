@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports MiteRio.PaymentSlipSearch
+Imports MiteRio.FK03Sha
 
 Partial Public Class PaymentSlipSearchForm
   Inherits System.Windows.Forms.Form
@@ -28,7 +28,7 @@ Partial Public Class PaymentSlipSearchForm
             ' successfully, is numeric, and is at least 5. Otherwise the designer width stays. The
             ' key suffix is the enum member name for the column index, or the bare number when the
             ' enum has no member for it.
-            If (Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(ii, PaymentSlipSearch.colIdx_FK03Sha).ToString, sTemp) = Com01Def.Com01Err.Ok) _
+            If (Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(ii, FK03Sha.colIdx_FK03Sha).ToString, sTemp) = Com01Def.Com01Err.Ok) _
               AndAlso IsNumeric(sTemp) AndAlso (CInt(sTemp) >= 5) Then
               .Columns(ii).Width = CInt(sTemp)
             End If
@@ -68,7 +68,7 @@ Partial Public Class PaymentSlipSearchForm
       For ii As Integer = 0 To 10
         ' All eleven columns are written, including hidden ones. RestoreColWidth skips hidden
         ' columns and values below 5, so it does not apply every saved width.
-        Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(ii, PaymentSlipSearch.colIdx_FK03Sha).ToString, .Columns(ii).Width)
+        Com05_IniSet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(ii, FK03Sha.colIdx_FK03Sha).ToString, .Columns(ii).Width)
       Next ii
     End With
 
@@ -144,7 +144,7 @@ Partial Public Class PaymentSlipSearchForm
       txtLastChgYmd_Fr.Text = ""
 
       '----------------------------------------<<処理完了ﾃﾞｰﾀを含む>>-+
-      If m_InitialCond.Default_LogData = PaymentSlipSearch.genmFK03ShaInitialCond_LogData.Include Then
+      If m_InitialCond.Default_LogData = FK03Sha.genmFK03ShaInitialCond_LogData.Include Then
         radLogData_Include.Checked = True
       Else
         radLogData_Declude.Checked = True
@@ -460,7 +460,7 @@ Partial Public Class PaymentSlipSearchForm
         End If
 
         '--------------------------------------------------------------------------------------<<
-        If PaymentSlipSearch.MakeSqlRead_FK03Sha(m_sSql, sErrMsg) <> Com01Def.Com01Err.Ok Then
+        If FK03Sha.MakeSqlRead_FK03Sha(m_sSql, sErrMsg) <> Com01Def.Com01Err.Ok Then
           Exit Sub
         End If
 
@@ -592,7 +592,7 @@ Partial Public Class PaymentSlipSearchForm
 
     Try
       '-----------------------------------------------------------<< 選択情報の前処理 >>-+
-      PaymentSlipSearch.m_SansyoInfo.SelectedList.Clear()
+      FK03Sha.m_SansyoInfo.SelectedList.Clear()
 
       '-----------------------------------------------------------<< 選択情報の生成 >>-+
       If m_InitialCond.CanMultiSelect Then
@@ -613,8 +613,8 @@ Partial Public Class PaymentSlipSearchForm
               ' row i was filled from table row i. Overlapping selection ranges add the same slip
               ' once per range.
               For jj As Integer = .Row To .Row + .RowCount - 1
-                PaymentSlipSearch.SetToStruct(_dataSet.Tables(0).Rows(jj), typWork)
-                PaymentSlipSearch.m_SansyoInfo.SelectedList.Add(typWork)
+                FK03Sha.SetToStruct(_dataSet.Tables(0).Rows(jj), typWork)
+                FK03Sha.m_SansyoInfo.SelectedList.Add(typWork)
               Next
             End With
           Next
@@ -628,16 +628,16 @@ Partial Public Class PaymentSlipSearchForm
               OrElse .ActiveRowIndex < 0 Then
             Exit Try
           End If
-          PaymentSlipSearch.SetToStruct(_dataSet.Tables(0).Rows(.ActiveRowIndex), typWork)
-          PaymentSlipSearch.m_SansyoInfo.SelectedList.Add(typWork)
+          FK03Sha.SetToStruct(_dataSet.Tables(0).Rows(.ActiveRowIndex), typWork)
+          FK03Sha.m_SansyoInfo.SelectedList.Add(typWork)
         End With
 
       End If
 
       ' The form closes only when at least one slip was collected. Otherwise it stays open and
       ' IsSelected is left unchanged.
-      If PaymentSlipSearch.m_SansyoInfo.SelectedList.Count > 0 Then
-        PaymentSlipSearch.m_SansyoInfo.IsSelected = True
+      If FK03Sha.m_SansyoInfo.SelectedList.Count > 0 Then
+        FK03Sha.m_SansyoInfo.IsSelected = True
         Me.Close()
       End If
 

@@ -57,7 +57,7 @@ Partial Public Class PaymentSlipSearchForm
 #End Region
 
 #Region "メンバー変数定義"
-    Private m_InitialCond As PaymentSlipSearch.gtypFK03ShaInitialCond
+    Private m_InitialCond As FK03Sha.gtypFK03ShaInitialCond
 
     Private _dataSet As DataSet
 

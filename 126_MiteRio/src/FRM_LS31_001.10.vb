@@ -71,7 +71,7 @@ Partial Public Class FRM_LS31_001
 
                     ' The first line carries either the direct-ship name or the supplier code and
                     ' name, depending on Bikou_Up.
-                    If m_Joken.Bikou_Up = MiteRio.CmnReportJyouken.ChkTyP.UnCmp Then
+                    If m_Joken.Bikou_Up = Bikou_Up_Hyo.Cyokusosaki Then
                         If CInt(PI_row("LINE_NO")) = 1 Then
                             .Cell("**直送先名１", 0, RowIdx).Value = CStr(PI_row("CHOKUSO_NM1")) 'ｺﾒﾝﾄ
                         End If
@@ -105,8 +105,8 @@ Partial Public Class FRM_LS31_001
                         .Cell("**仕入金額", 0, RowIdx).Value = CDec(PI_row("SIR_KIN")) '仕入金額
                     Else
                         Select Case m_Joken.ZeiSyutuHou
-                            Case MiteRio.CmnReportJyouken.ZeiSyutuHouTy.TyIith
-                                ' With TyIith, the last tax line shows the lump-sum tax and every
+                            Case FKDef.genmZeiSansyutu.Denpyo
+                                ' With Denpyo, the last tax line shows the lump-sum tax and every
                                 ' other line shows only the amount.
                                 If CDbl(PI_row("LINE_NO")) >= gunyTAX_LAST_LINE_NO Then       '最終行
                                     .Cell("**仕入税", 0, RowIdx).Attr.Format = "#,##0" '仕入税
@@ -202,8 +202,8 @@ Partial Public Class FRM_LS31_001
                         If CInt(PI_row("GENKAKE_FL")) = 1 Then
 
                             '買掛残高に加減算
-                            If m_Joken.ZeiSyutuHou = MiteRio.CmnReportJyouken.ZeiSyutuHouTy.TyIith Then
-                                ' With TyIith the slip's lump-sum tax is added instead of the
+                            If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
+                                ' With Denpyo the slip's lump-sum tax is added instead of the
                                 ' per-line tax.
                                 Genkake = CDec(PI_row("SIR_ZEIOFF")) + CDec(PI_row("SIR_IKKATUZEI"))
                             Else
@@ -213,7 +213,7 @@ Partial Public Class FRM_LS31_001
                         ElseIf CInt(PI_row("GENKAKE_FL")) = 3 Then
 
                             '前払残高に加減算
-                            If m_Joken.ZeiSyutuHou = MiteRio.CmnReportJyouken.ZeiSyutuHouTy.TyIith Then
+                            If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                                 GenOff = CDec(PI_row("SIR_ZEIOFF")) + CDec(PI_row("SIR_IKKATUZEI"))
                             Else
                                 GenOff = CDec(PI_row("SIR_ZEIOFF")) + CDec(PI_row("SIR_ZEI"))

@@ -55,7 +55,7 @@ Partial Public Class FRM_LS31_001
                         Then
                         GoTo NextSkip
                     End If
-                ElseIf m_Joken.Taisyo = MDL_LS31_001.Taisyo.MaeHarai Then
+                ElseIf m_Joken.Taisyo = MDL_LS31_001.Taisyo.Mae Then
                     'KanaCdから仕入先[TO]までの前繰及び前払があるデータのみ出力する
                     If ((drKyu Is Nothing AndAlso CStr(DtZan.Rows(i)("SIHSK_CD")) <> CStr(DtZan.Rows(i)("T_SIHSK_CD"))) And
                         CDec(DtZan.Rows(i)("MAE_START_ZAN")) = 0 And

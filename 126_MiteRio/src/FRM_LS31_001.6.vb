@@ -318,9 +318,9 @@ Partial Public Class FRM_LS31_001
 
             m_Design_StartRow = 9
             m_Design_Rows = 2
-            ' With reconciliation not in use (Inv), the no-reconciliation sheets are used. Both
+            ' With reconciliation not in use (Nasi), the no-reconciliation sheets are used. Both
             ' layouts use 61 rows per page.
-            If gunyUSE_SHA_KESI = genmKyokaKbn.Inv Then
+            If gunyUSE_SHA_KESI = genmKyokaKbn.Nasi Then
                 m_Design_PageRow = C_DSN_PAGEROW_KESIARI
                 '残高列が非表示の場合
                 If spdMain.Sheets(0).Columns(11).Visible Then
@@ -452,7 +452,7 @@ Partial Public Class FRM_LS31_001
                                 CDec(w_dtZan.Rows(w_Idx).Item("MAE_END_ZAN")) = 0 Then
                                 w_fg = True
                             End If
-                        ElseIf m_Joken.Taisyo = Taisyo.Maebara Then
+                        ElseIf m_Joken.Taisyo = Taisyo.Mae Then
 
                             If (m_Joken.Jogai_StartZan0 = True And CDec(w_dtZan.Rows(w_Idx).Item("MAE_START_ZAN")) = 0) OrElse
                                 (m_Joken.Jogai_Hassei0 = True And w_Row Is Nothing) OrElse
@@ -512,14 +512,14 @@ Partial Public Class FRM_LS31_001
                                 If m_Joken.Taisyo = Taisyo.All Then
                                     .Cell("**前払残高", 0, 0).Value = "前払残高"
                                     .Cell("**買掛残高", 0, 0).Value = "買掛残高"
-                                ElseIf m_Joken.Taisyo = Taisyo.Maebara Then
+                                ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                                     .Cell("**前払残高", 0, 0).Value = "前払残高"
                                 Else
                                     .Cell("**買掛残高", 0, 0).Value = "買掛残高"
                                 End If
                             End If
 
-                            If m_Joken.Bikou_Up = Bikou_Up_Hyo.Chokusou Then
+                            If m_Joken.Bikou_Up = Bikou_Up_Hyo.Cyokusosaki Then
                                 .Cell("**直送先仕入先名", 0, 0).Value = "直送先名1"
                             ElseIf m_Joken.Bikou_Up = Bikou_Up_Hyo.Sirsk Then
                                 .Cell("**直送先仕入先名", 0, 0).Value = "仕入先コード＋仕入先略名"

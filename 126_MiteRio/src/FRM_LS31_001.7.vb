@@ -53,7 +53,7 @@ Partial Public Class FRM_LS31_001
                     If MDL_LS31_Main.m_Joken.Taisyo = MDL_LS31_001.Taisyo.All Then
                         .Cell("**前払残高").Value = "前払残高"
                         .Cell("**買掛残高").Value = "買掛残高"
-                    ElseIf MDL_LS31_Main.m_Joken.Taisyo = MDL_LS31_001.Taisyo.MaeBara Then
+                    ElseIf MDL_LS31_Main.m_Joken.Taisyo = MDL_LS31_001.Taisyo.Mae Then
                         .Cell("**前払残高").Value = "前払残高"
                     Else
                         .Cell("**買掛残高").Value = "買掛残高"

@@ -134,7 +134,7 @@ Partial Public Class FRM_LS31_001
                     ' empty.
                     If stKei.Genkake_Fl = 1 Then 'add start 20181205
                         If stKei.Shaden_Syu_Fl = 2 Then
-                            If m_Joken.Taisyo = Taisyo.Genkin_NinkanMiSime Then
+                            If m_Joken.Taisyo = Taisyo.Mae Then
                                 GSheet.Cells(intCntRow + 1, 10).Value = stKei.MaeFuriShaKin
                             ElseIf m_Joken.Taisyo = Taisyo.All Then 'add start 20190514
                                 GSheet.Cells(intCntRow + 1, 10).ForeColor = Color.Blue
@@ -151,9 +151,9 @@ Partial Public Class FRM_LS31_001
                         Else
                             If m_Joken.Taisyo = Taisyo.All Then
                                 ' The All and default branches subtract MaeFuriShaKin. Only
-                                ' Genkin_NinkanMiSime adds it.
+                                ' Mae adds it.
                                 GSheet.Cells(intCntRow + 1, 10).Value = stKei.KaiShaKin * -1 + stKei.MaeShaKin - stKei.MaeFuriShaKin  '20180830
-                            ElseIf m_Joken.Taisyo = Taisyo.Genkin_NinkanMiSime Then
+                            ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                                 GSheet.Cells(intCntRow + 1, 10).Value = stKei.KaiShaKin * -1 + stKei.MaeShaKin + stKei.MaeFuriShaKin  '20180830
                             Else
                                 GSheet.Cells(intCntRow + 1, 10).Value = stKei.KaiShaKin * -1 + stKei.MaeShaKin - stKei.MaeFuriShaKin  '20180830
@@ -171,13 +171,13 @@ Partial Public Class FRM_LS31_001
                 '20200817 運用依頼No.134 再修正展開 End   *****
                 If m_Joken.chkSirsk_Out = False Then
                     ' All writes both balances: prepayment on the upper row and payables on the
-                    ' lower row. Genkin_NinkanMiSime writes only the upper row, and any other
+                    ' lower row. Mae writes only the upper row, and any other
                     ' Taisyo writes only the lower row. AddRowKurikosi uses the same row
                     ' placement.
                     If m_Joken.Taisyo = Taisyo.All Then
                         GSheet.Cells(intCntRow + 1, 11).Value = stKei.KaiStartZan + stKei.SirZeikomi + stKei.KaiShaKin + stKei.MaeFuriShaKin '開始残 + 仕入金額 - 買掛金支払(20180830) + 前払金充当支払
                         GSheet.Cells(intCntRow, 11).Value = stKei.MaeStartZan + stKei.MaeZeikomi + stKei.MaeShaKin + stKei.MaeFuriShaKin
-                    ElseIf m_Joken.Taisyo = Taisyo.Genkin_NinkanMiSime Then
+                    ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                         GSheet.Cells(intCntRow, 11).Value = stKei.MaeStartZan + stKei.MaeZeikomi + stKei.MaeShaKin + stKei.MaeFuriShaKin  '前月未締めの場合は繰越1行目に残高表示
                     Else
                         GSheet.Cells(intCntRow + 1, 11).Value = stKei.KaiStartZan + stKei.SirZeikomi + stKei.KaiShaKin + stKei.MaeFuriShaKin
@@ -233,7 +233,7 @@ Partial Public Class FRM_LS31_001
                 If m_Joken.Taisyo = Taisyo.All Then
                     GSheet.Cells(intCntRow, 11).Value = m_sirKei.MaeStartZan
                     GSheet.Cells(intCntRow + 1, 11).Value = m_sirKei.KaiStartZan
-                ElseIf m_Joken.Taisyo = Taisyo.Genkin_NinkanMiSime Then
+                ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                     GSheet.Cells(intCntRow, 11).Value = m_sirKei.MaeStartZan
                 Else
                     GSheet.Cells(intCntRow + 1, 11).Value = m_sirKei.KaiStartZan

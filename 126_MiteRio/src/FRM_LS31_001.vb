@@ -82,15 +82,6 @@ Partial Public Class FRM_LS31_001
 #Region "内部変数"
 
 #Region "進行モード"
-    ''' <summary>
-    ''' Only Hyouji is given a value; Insatu and Preview take 1 and 2 from their order, so inserting
-    ''' a member renumbers them.
-    ''' </summary>
-    Private Enum MyMode
-        Hyouji = 0      '0:表示モード
-        Insatu          '1:印刷モード
-        Preview         '2:プレビューモード
-    End Enum
 #End Region
 
     '----------------------------------------------------------------------
@@ -155,10 +146,6 @@ Partial Public Class FRM_LS31_001
 
     Private m_ds As DataSet             'データセット
     Private m_dsZan As DataSet          '繰越残データセット
-    ''' <summary>
-    ''' Being a class, KeiStruct fields stay Nothing until an instance is assigned, so reading a
-    ''' total before then throws.
-    ''' </summary>
     Private m_denKei As KeiStruct       '伝票計
     Private m_sirKei As KeiStruct       '仕入計
 
@@ -178,21 +165,5 @@ Partial Public Class FRM_LS31_001
     Private m_xlsOutRowCount As Integer     'Excel出力の行カウント
 #End Region
 
-#Region "構造体"
-    ''' <summary>
-    ''' A class rather than a Structure: passing an instance shares it, so totals added through one
-    ''' reference are seen by every holder.
-    ''' </summary>
-    Protected Class KeiStruct
-        ''' <summary>
-        ''' Decimal keeps yen amounts exact when summed, and each total starts at 0 in a new
-        ''' instance.
-        ''' </summary>
-        Public zeikomiKei As Decimal    '税込み計
-        Public zeinukiKei As Decimal    '税抜き計
-        Public syouhizeiKei As Decimal  '消費税計
-        Public siharaiKei As Decimal    '支払金額計
-    End Class
-#End Region
 
 End Class

@@ -66,7 +66,7 @@ Partial Public Class FRM_LS31_001
             spdMain.Sheets(0).Columns(16).Visible = False
 
             ' Column 12 is only ever hidden here and is never shown again in this method.
-            If gunyUSE_SHA_KESI = MiteRio.FKDef.genmUseType.NotUse Then
+            If gunyUSE_SHA_KESI = FKDef.genmKyokaKbn.Nasi Then
                 spdMain.Sheets(0).Columns(12).Visible = False
             End If
 
@@ -532,7 +532,7 @@ Partial Public Class FRM_LS31_001
                     spdMain.ActiveSheet.RowCount = 0
 
                     '見出し設定
-                    If m_Joken.Bikou_Up = Bikou_UP.Up1 Then
+                    If m_Joken.Bikou_Up = Bikou_Up_Hyo.Cyokusosaki Then
                         spdMain.ActiveSheet.ColumnHeader.Cells(0, C_DSN_COLS_KESINASI_ZANNASI).Text = "直送先名1"
                     Else
                         spdMain.ActiveSheet.ColumnHeader.Cells(0, C_DSN_COLS_KESINASI_ZANNASI).Text = "仕入先コード + 仕入先略名"

@@ -254,7 +254,7 @@ Public Class FRM_LU30_001
             txtSeqskCdTo.CdCheck()
             FK04.FK04_SetCombo_Jigyou(True, strFuncError, cboJigyou)
             FK04.FK04_GetComboSelectIndex(cboJigyou, MDL_LU30_Main.m_Joken.TokJigyouCd, True, -1, 0)
-            If MDL_LU30_Main.m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.ikkatuzei Then
+            If MDL_LU30_Main.m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                 cboZeiSyutuHou.SelectedIndex = 0
             Else
                 cboZeiSyutuHou.SelectedIndex = 1
@@ -680,7 +680,7 @@ JUMP_MSGOUT:
             ' the message below.
             MDL_LU30_Main.m_Joken.TokJigyouCd = CStr(cboJigyou.SelectedItem.Tag)
             ' ZeiSyutuHou stores the combo index as is. The constructor maps only
-            ' genmZeiSansyutu.ikkatuzei to index 0, so that enum value has to be 0 and the item
+            ' genmZeiSansyutu.Denpyo (一括税) to index 0, so that enum value has to be 0 and the item
             ' order 一括税, 調整税 must not change.
             MDL_LU30_Main.m_Joken.ZeiSyutuHou = cboZeiSyutuHou.SelectedIndex
 

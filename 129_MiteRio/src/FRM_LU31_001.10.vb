@@ -39,8 +39,8 @@ Partial Public Class FRM_LU31_001
         Public Nyuden_Syu_FL As Integer
         Public LineSu As Integer
 
-        Public Sub Initialize(PI_IsDenKei As Boolean, ByRef PI_dataRow As DataRow,
-                              PI_UriStartZan As Decimal, PI_MaeStartZan As Decimal)
+        Public Sub Initialize(PI_IsDenKei As Boolean, Optional ByRef PI_dataRow As DataRow = Nothing,
+                              Optional PI_UriStartZan As Decimal = 0, Optional PI_MaeStartZan As Decimal = 0)
 
             ' Every field is reset first, so a reused KeiStruct carries nothing over from the
             ' previous total, and a Nothing row leaves all amounts at zero.
@@ -123,7 +123,7 @@ Partial Public Class FRM_LU31_001
                             Me.UriStartZan = PI_dataRow.Item("START_ZAN")
                             Me.MaeStartZan = PI_dataRow.Item("MAE_START_ZAN")
 
-                        ElseIf m_Joken.Taisyo = Taisyo.MaeUke Then
+                        ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                             Me.MaeStartZan = PI_dataRow.Item("MAE_START_ZAN")
 
                         Else
@@ -139,7 +139,7 @@ Partial Public Class FRM_LU31_001
                     Me.UriCurrentZan = Me.UriStartZan
                     Me.MaeCurrentZan = Me.MaeStartZan
 
-                ElseIf m_Joken.Taisyo = Taisyo.MaeUke Then
+                ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                     Me.MaeCurrentZan = Me.MaeStartZan
 
                 Else
@@ -217,20 +217,20 @@ Partial Public Class FRM_LU31_001
                 ' Each Taisyo case writes only the balance columns it shows, and the carried-over
                 ' label is written in all three.
                 If m_Joken.Taisyo = Taisyo.All Then
-                    .Cell("**残高_前受", , m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_前受", , m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
+                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
                     ' The full-width spaces push the label to the right within the item name cell.
-                    .Cell("**品名", , m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
-                    .Cell("**残高_売掛", , m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_売掛", , m_xlsOutRowCount).Value = m_tokKei.UriStartZan
-                ElseIf m_Joken.Taisyo = Taisyo.MaeUke Then
-                    .Cell("**残高_前受", , m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_前受", , m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
-                    .Cell("**品名", , m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
+                    .Cell("**品名", 0, m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
+                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Value = m_tokKei.UriStartZan
+                ElseIf m_Joken.Taisyo = Taisyo.Mae Then
+                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
+                    .Cell("**品名", 0, m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
                 Else
-                    .Cell("**品名", , m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
-                    .Cell("**残高_売掛", , m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_売掛", , m_xlsOutRowCount).Value = m_tokKei.UriStartZan
+                    .Cell("**品名", 0, m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
+                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Value = m_tokKei.UriStartZan
                 End If
             End With
 

@@ -89,7 +89,7 @@ Partial Public Class FRM_LU31_001
                 Select Case m_Joken.Taisyo
                     Case MDL_LU31_001.Taisyo.All   '全得意先
                         ' Each case reads a different set of balances: All uses both pairs,
-                        ' Sassihiki only the MAE_ pair, and the rest only START_ZAN and END_ZAN.
+                        ' Mae only the MAE_ pair, and the rest only START_ZAN and END_ZAN.
                         If (rKesiNasi Is Nothing AndAlso CStr(dtZanNasi.Rows(irZan)("SEQSK_CD")) <> CStr(dtZanNasi.Rows(irZan)("T_SEQSK_CD")) _
                             And CDec(dtZanNasi.Rows(irZan)("START_ZAN")) = 0 And CDec(dtZanNasi.Rows(irZan)("END_ZAN")) = 0 And CDec(dtZanNasi.Rows(irZan)("MAE_START_ZAN")) = 0 And CDec(dtZanNasi.Rows(irZan)("MAE_END_ZAN")) = 0) OrElse _
                            (m_Joken.Jogai_StartZan0 And CDec(dtZanNasi.Rows(irZan)("START_ZAN")) = 0 And CDec(dtZanNasi.Rows(irZan)("MAE_START_ZAN")) = 0) OrElse _
@@ -100,7 +100,7 @@ Partial Public Class FRM_LU31_001
                         If (m_Joken.Jogai_All0 AndAlso rKesiNasi Is Nothing AndAlso CDec(dtZanNasi.Rows(irZan)("START_ZAN")) = 0) And CDec(dtZanNasi.Rows(irZan)("END_ZAN")) = 0 And CDec(dtZanNasi.Rows(irZan)("MAE_START_ZAN")) = 0 And CDec(dtZanNasi.Rows(irZan)("MAE_END_ZAN")) = 0 Then
                             GoTo jump2
                         End If
-                    Case MDL_LU31_001.Taisyo.Sassihiki  '割戻調整なし
+                    Case MDL_LU31_001.Taisyo.Mae  '割戻調整なし
                         If (rKesiNasi Is Nothing AndAlso CStr(dtZanNasi.Rows(irZan)("SEQSK_CD")) <> CStr(dtZanNasi.Rows(irZan)("T_SEQSK_CD")) _
                             And CDec(dtZanNasi.Rows(irZan)("MAE_START_ZAN")) = 0 And CDec(dtZanNasi.Rows(irZan)("MAE_END_ZAN")) = 0) OrElse _
                            (m_Joken.Jogai_StartZan0 And CDec(dtZanNasi.Rows(irZan)("MAE_START_ZAN")) = 0) OrElse _
@@ -145,7 +145,7 @@ Partial Public Class FRM_LU31_001
                 spdMain.ActiveSheet.RowCount = 0
 
                 '納入先名２のタイトルを変更。
-                If m_Joken.Bikou_Up = MDL_LU31_001.BikouUp.NounyusakiNM Then
+                If m_Joken.Bikou_Up = MDL_LU31_001.Bikou_Up_Hyo.Nounyusaki Then
                     spdMain.ActiveSheet.ColumnHeader.Cells(0, C_DSN_COLS_KESINASI_ZANNASI).Text = "納入先名1"      '2022/06/09 id:2 変更
                 Else
                     spdMain.ActiveSheet.ColumnHeader.Cells(0, C_DSN_COLS_KESINASI_ZANNASI).Text = "得意先コード + 得意先略名"
@@ -290,8 +290,8 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
     Private Sub CalcAddDenKei(ByRef PI_Row As DataRow)
         ' GENKAKE_FL picks the group: Urikake for sales, Maeuke for advance payments, and any
         ' other value is treated as cash.
-        If CInt(PI_Row("GENKAKE_FL")) = FKDef.genmGenkakeFlag.Urikake Then
-            If CInt(PI_Row("URIK_FUGO")) = FKDef.genmUrikFugou.Plus Then
+        If CInt(PI_Row("GENKAKE_FL")) = FKDef.genmGenKakeFl.Kake Then
+            If CInt(PI_Row("URIK_FUGO")) = FKDef.genmKasanFugo.Plus Then
                 m_denKei.UriKin = m_denKei.UriKin + CDec(PI_Row("URI_KIN"))
                 m_denKei.UriZeiOff = m_denKei.UriZeiOff + CDec(PI_Row("URI_ZEIOFF"))
                 ' With DenUti, URI_KIN is already the tax-inclusive amount. Otherwise the
@@ -301,8 +301,8 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                     m_denKei.UriZei = m_denKei.UriZei + CDec(PI_Row("URI_ZEI"))
                     m_denKei.UriZeikomi = m_denKei.UriZeikomi + CDec(PI_Row("URI_KIN"))
                 Else
-                    ' Under ttlT the tax comes from URI_IKKATUZEI instead of URI_ZEI.
-                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSyutuHou.ttlT Then
+                    ' Under Denpyo the tax comes from URI_IKKATUZEI instead of URI_ZEI.
+                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                         m_denKei.UriZei = m_denKei.UriZei + CDec(PI_Row("URI_IKKATUZEI"))
                         m_denKei.UriZeikomi = m_denKei.UriZeikomi + (CDec(PI_Row("URI_ZEIOFF")) + CDec(PI_Row("URI_IKKATUZEI")))
                     Else
@@ -312,14 +312,14 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                 End If
                 m_denKei.MiKesiKin = m_denKei.MiKesiKin + (CDec(PI_Row("KESI_TAISYO")) - CDec(PI_Row("KESI_KIN")))
                 m_denKei.UriNykKin = m_denKei.UriNykKin + CDec(PI_Row("NYK_KIN"))
-            ElseIf CInt(PI_Row("URIK_FUGO")) = FKDef.genmUrikFugou.Minus Then
+            ElseIf CInt(PI_Row("URIK_FUGO")) = FKDef.genmKasanFugo.Minus Then
                 m_denKei.UriKin = m_denKei.UriKin - CDec(PI_Row("URI_KIN"))
                 m_denKei.UriZeiOff = m_denKei.UriZeiOff - CDec(PI_Row("URI_ZEIOFF"))
                 If m_denKei.TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
                     m_denKei.UriZei = m_denKei.UriZei - CDec(PI_Row("URI_ZEI"))
                     m_denKei.UriZeikomi = m_denKei.UriZeikomi - CDec(PI_Row("URI_KIN"))
                 Else
-                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSyutuHou.ttlT Then
+                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                         m_denKei.UriZei = m_denKei.UriZei - CDec(PI_Row("URI_IKKATUZEI"))
                         m_denKei.UriZeikomi = m_denKei.UriZeikomi - (CDec(PI_Row("URI_ZEIOFF")) + CDec(PI_Row("URI_IKKATUZEI")))
                     Else
@@ -330,14 +330,14 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                 m_denKei.MiKesiKin = m_denKei.MiKesiKin - (CDec(PI_Row("KESI_TAISYO")) + CDec(PI_Row("KESI_KIN"))) 'UPD 2012/05/01
                 ' On minus rows of this type, the receipt goes to MaeFuriNykKin instead of
                 ' UriNykKin.
-                If CInt(PI_Row("NYUDEN_SYU_FL")) = DennyuSyuFlag.datSaikenKouhu Then
+                If CInt(PI_Row("NYUDEN_SYU_FL")) = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
                     m_denKei.MaeFuriNykKin = m_denKei.MaeFuriNykKin - CDec(PI_Row("NYK_KIN"))
                 Else
                     m_denKei.UriNykKin = m_denKei.UriNykKin - CDec(PI_Row("NYK_KIN"))
                 End If
             End If
-        ElseIf CInt(PI_Row("GENKAKE_FL")) = FKDef.genmGenkakeFlag.Maeuke Then '前受金の場合
-            If CInt(PI_Row("MUKE_FUGO")) = FKDef.genmMaeukeFugou.Plus Then
+        ElseIf CInt(PI_Row("GENKAKE_FL")) = FKDef.genmGenKakeFl.Mae Then '前受金の場合
+            If CInt(PI_Row("MUKE_FUGO")) = FKDef.genmKasanFugo.Plus Then
                 m_denKei.MaeKin = m_denKei.MaeKin + CDec(PI_Row("URI_KIN"))
                 m_denKei.MaeZeiOff = m_denKei.MaeZeiOff + CDec(PI_Row("URI_ZEIOFF"))
 
@@ -345,7 +345,7 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                     m_denKei.MaeZei = m_denKei.MaeZei + CDec(PI_Row("URI_ZEI"))
                     m_denKei.MaeZeikomi = m_denKei.MaeZeikomi + CDec(PI_Row("URI_KIN"))
                 Else
-                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSyutuHou.ttlT Then
+                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                         m_denKei.MaeZei = m_denKei.MaeZei + CDec(PI_Row("URI_IKKATUZEI"))
                         m_denKei.MaeZeikomi = m_denKei.MaeZeikomi + (CDec(PI_Row("URI_ZEIOFF")) + CDec(PI_Row("URI_IKKATUZEI")))
                     Else
@@ -355,7 +355,7 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                 End If
                 m_denKei.MaeNykKin = m_denKei.MaeNykKin + CDec(PI_Row("NYK_KIN"))
 
-            ElseIf CInt(PI_Row("MUKE_FUGO")) = FKDef.genmMaeukeFugou.Minus Or CInt(PI_Row("MUKE_FUGO")) = FKDef.genmMaeukeFugou.none Then
+            ElseIf CInt(PI_Row("MUKE_FUGO")) = FKDef.genmKasanFugo.Minus Or CInt(PI_Row("MUKE_FUGO")) = FKDef.genmKasanFugo.Nasi Then
                 m_denKei.MaeKin = m_denKei.MaeKin - (CDec(PI_Row("URI_KIN")) * -1)
                 m_denKei.MaeZeiOff = m_denKei.MaeZeiOff - (CDec(PI_Row("URI_ZEIOFF")) * -1)
 
@@ -363,7 +363,7 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                     m_denKei.MaeZei = m_denKei.MaeZei + CDec(PI_Row("URI_ZEI"))
                     m_denKei.MaeZeikomi = m_denKei.MaeZeikomi + CDec(PI_Row("URI_KIN"))
                 Else
-                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSyutuHou.ttlT Then
+                    If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                         m_denKei.MaeZei = m_denKei.MaeZei + CDec(PI_Row("URI_IKKATUZEI"))
                         m_denKei.MaeZeikomi = m_denKei.MaeZeikomi + (CDec(PI_Row("URI_ZEIOFF")) + CDec(PI_Row("URI_IKKATUZEI")))
                     Else
@@ -383,7 +383,7 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                 m_denKei.GenZei = m_denKei.GenZei + CDec(PI_Row("URI_ZEI"))
                 m_denKei.GenZeikomi = m_denKei.GenZeikomi + CDec(PI_Row("URI_KIN"))
             Else
-                If m_Joken.ZeiSyutuHou = FKDef.genmZeiSyutuHou.ttlT Then
+                If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Denpyo Then
                     m_denKei.GenZei = m_denKei.GenZei + CDec(PI_Row("URI_IKKATUZEI"))
                     m_denKei.GenZeikomi = m_denKei.GenZeikomi + (CDec(PI_Row("URI_ZEIOFF")) + CDec(PI_Row("URI_IKKATUZEI")))
                 Else

@@ -63,7 +63,7 @@ Partial Public Class FRM_LU31_001
                     .Cells(i_pos, 9).Value = CStr(PI_row("URI_KAZEI_RM")) & " " & _
                         If(CInt(PI_row("URI_ZEIRIT")) = 0, "", CStr(PI_row("URI_ZEIRIT")) & "%")
 
-                    If m_Joken.Bikou_Up = E_BIKOU_URIAGE.BKUP_KESINUSI Then
+                    If m_Joken.Bikou_Up = Bikou_Up_Hyo.Nounyusaki Then
                         If CInt(PI_row("LINE_NO")) = 1 Then
                             .Cells(i_pos, C_DSN_COLS_KESINASI_ZANNASI).Text = Trim(CStr(PI_row("NOUNYU_NM1")))
                         End If
@@ -94,7 +94,7 @@ Partial Public Class FRM_LU31_001
                     Else                                                                                    '外税
                         ' In bulk tax mode only the last line gets a tax figure (URI_IKKATUZEI).
                         ' The lines before it get only the amount.
-                        If m_Joken.ZeiSyutuHou = E_ZEISYUTU.ZS_Ittyoubari Then
+                        If m_Joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
                             If CDbl(PI_row("LINE_NO")) >= FK01.gunyTAX_LAST_LINE_NO Then
                                 '一括課税で最終行なら、一括消費税を出力
                                 .Cells(i_pos, 8).Value = Format(PI_row("URI_IKKATUZEI"), "#,##0")
@@ -178,7 +178,7 @@ Partial Public Class FRM_LU31_001
                     ' slip's amount to the matching balance.
                     If CStr(PI_row("LAST_LINE")) = "1" Then
                         If CInt(PI_row("GENKAKE_FL")) = 1 Then
-                            If m_Joken.ZeiSyutuHou = E_ZEISYUTU.ZS_Ittyoubari Then
+                            If m_Joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
                                 ' For example, URI_ZEIOFF 10,000 plus URI_IKKATUZEI 1,000 gives
                                 ' 11,000. Bulk tax mode takes the bulk tax, and other modes take
                                 ' URI_ZEI.
@@ -187,7 +187,7 @@ Partial Public Class FRM_LU31_001
                                 cUristart_G = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_ZEI"))
                             End If
                         ElseIf CInt(PI_row("GENKAKE_FL")) = 3 Then
-                            If m_Joken.ZeiSyutuHou = E_ZEISYUTU.ZS_Ittyoubari Then
+                            If m_Joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
                                 cZZKesika_G = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_IKKATUZEI"))
                             Else
                                 cZZKesika_G = CDec(PI_row("URI_ZEIOFF")) + CDec(PI_row("URI_ZEI"))
@@ -240,7 +240,7 @@ Partial Public Class FRM_LU31_001
                                         .Cells(i_pos, 11).Value = m_denKei.MaeStartZan
                                     End If
                                 End If
-                            ElseIf m_Joken.Taisyo = E_SYORITAISYO.STT_MAEUKE Then
+                            ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                                 'デフォルト、前受分はZZZANNASIから
                                 If CInt(PI_row("MUKE_FUGO")) = 1 Then
                                     .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin + cZZKesika_G + CDec(PI_row("NYK_KIN"))
@@ -370,7 +370,7 @@ Partial Public Class FRM_LU31_001
 
                         If prmKei.Genkake_Fl = 1 Then            '消込タイプ1　現金
                             If prmKei.Nyuden_Syu_FL = 2 Then '前受売上
-                                If m_Joken.Taisyo = E_SYORITAISYO.STT_MAEUKE Then '前受
+                                If m_Joken.Taisyo = Taisyo.Mae Then '前受
                                     .Cells(i_pos + 1, 10).Value = prmKei.MaeFuriNykKin           '消込額（計）
                                 ElseIf m_Joken.Taisyo = MDL_LU31_001.Taisyo.All Then
                                     .Cells(i_pos + 1, 10).ForeColor = Color.Blue
@@ -391,7 +391,7 @@ Partial Public Class FRM_LU31_001
                             If m_Joken.Taisyo = MDL_LU31_001.Taisyo.All Then
                                 'データタイプ「７＝伝票計」のとき、前前受消込額を含めた値を表示（内訳は明細に表示）
                                 .Cells(i_pos + 1, 10).Value = prmKei.UriNykKin * -1 + prmKei.MaeNykKin - prmKei.MaeFuriNykKin           '消込額（計）
-                            ElseIf m_Joken.Taisyo = E_SYORITAISYO.STT_MAEUKE Then
+                            ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                                 'データタイプ「７＝伝票計」のとき、前前受消込額を含めた値を表示（内訳は明細に表示）
                                 .Cells(i_pos + 1, 10).Value = prmKei.UriNykKin * -1 + prmKei.MaeNykKin + prmKei.MaeFuriNykKin           '消込額（計）
                             Else
@@ -410,7 +410,7 @@ Partial Public Class FRM_LU31_001
                             ' 1,000, MaeNykKin 0 and MaeFuriNykKin 0 give 4,000.
                             .Cells(i_pos + 1, 11).Value = prmKei.UriStartZan + prmKei.UriZeikomi + prmKei.UriNykKin + prmKei.MaeFuriNykKin         '残高（計）
                             .Cells(i_pos, 11).Value = prmKei.MaeStartZan - prmKei.MaeZeikomi + prmKei.MaeNykKin + prmKei.MaeFuriNykKin         '残高（計）
-                        ElseIf m_Joken.Taisyo = E_SYORITAISYO.STT_MAEUKE Then
+                        ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                             .Cells(i_pos, 11).Value = prmKei.MaeStartZan - prmKei.MaeZeikomi + prmKei.MaeNykKin + prmKei.MaeFuriNykKin         '残高（計）
                         Else
                             .Cells(i_pos + 1, 11).Value = prmKei.UriStartZan + prmKei.UriZeikomi + prmKei.UriNykKin + prmKei.MaeFuriNykKin         '残高（計）

@@ -41,7 +41,7 @@ Partial Public Class FRM_LU31_001
                     If m_Joken.Taisyo = Taisyo.All Then
                         .Cells(rowNo, 11).Value = m_tokKei.MaeStartZan
                         .Cells(rowNo + 1, 11).Value = m_tokKei.UriStartZan
-                    ElseIf m_Joken.Taisyo = Taisyo.Maeuke Then
+                    ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                         .Cells(rowNo, 11).Value = m_tokKei.MaeStartZan
                     Else
                         .Cells(rowNo + 1, 11).Value = m_tokKei.UriStartZan
@@ -215,7 +215,7 @@ Partial Public Class FRM_LU31_001
                                 GoTo TOK_NEXT
                             End If
 
-                        ElseIf m_Joken.Taisyo = Taisyo.Maeuke Then
+                        ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                             ' Maeuke tests only the MAE_ columns. The Else branch tests only
                             ' START_ZAN and END_ZAN.
                             If (m_Joken.Jogai_StartZan0 And CDec(dtTok.Rows(i_tok).Item("MAE_START_ZAN")) = 0) OrElse
@@ -279,14 +279,14 @@ Partial Public Class FRM_LU31_001
                             If m_Joken.Taisyo = Taisyo.All Then
                                 .Cell("**前受残高").Value = "前受残高"
                                 .Cell("**売掛残高").Value = "売掛残高"
-                            ElseIf m_Joken.Taisyo = Taisyo.Maeuke Then
+                            ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                                 .Cell("**前受残高").Value = "前受残高"
                             Else
                                 .Cell("**売掛残高").Value = "売掛残高"
                             End If
                         End If
 
-                        If m_Joken.Bikou_Up = Bikou_Up_Hyo.Shuka Then
+                        If m_Joken.Bikou_Up = Bikou_Up_Hyo.Nounyusaki Then
                             .Cell("**納入得意先名").Value = "納入先名1"
                         ElseIf m_Joken.Bikou_Up = Bikou_Up_Hyo.Toksk Then
                             .Cell("**納入得意先名").Value = "得意先コード＋得意先略名"
@@ -522,7 +522,7 @@ PRINT_END:
                         If m_Joken.Taisyo = Taisyo.All Then
                             .Cell("**前受残高").Value = "前受残高"
                             .Cell("**売掛残高").Value = "売掛残高"
-                        ElseIf m_Joken.Taisyo = Taisyo.Maeuke Then
+                        ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                             .Cell("**前受残高").Value = "前受残高"
                         Else
                             .Cell("**売掛残高").Value = "売掛残高"
@@ -530,7 +530,7 @@ PRINT_END:
                     End If
                 End If
 
-                If m_Joken.Bikou_Up = Bikou_Up_Hyo.Shuka Then
+                If m_Joken.Bikou_Up = Bikou_Up_Hyo.Nounyusaki Then
                     .Cell("**納入得意先名").Value = "納入先名1"
                 ElseIf m_Joken.Bikou_Up = Bikou_Up_Hyo.Toksk Then
                     .Cell("**納入得意先名").Value = "得意先コード＋得意先略名"

@@ -167,7 +167,7 @@ Partial Public Class FRM_LZ11_001
                             .Cells(lngPoint_RowAdd, 8).Text = drInfos(i).Item("ZAI_TANKA_FL")
 
                             '帳票種別によって出力項目を切り分け
-                            If m_Joken.Tyohyo = TyohyoSyu.Tanaka Then
+                            If m_Joken.Tyohyo = TyohyoSyu.Hin Then
                                 .Cells(lngPoint_RowAdd, 7).Text = drInfos(i).Item("TANA_HOU") '棚卸時評価方法
 
                                 Select Case CStr(drInfos(i).Item("TANA_HOU"))
@@ -269,8 +269,8 @@ Partial Public Class FRM_LZ11_001
 
                         '改ページキーの指定がある場合には『計』行を付与
                         '///////////////////////////////////////////////////////////////
-                        If m_Joken.KaiPage_Souko <> KaiPageSetSyu.None Or _
-                           m_Joken.KaiPage_Hinbnr <> KaiPageSetSyu.None Then
+                        If m_Joken.KaiPage_Souko <> 0 Or _
+                           m_Joken.KaiPage_Hinbnr <> 0 Then
 
                             ' A subtotal row is added only when a warehouse or product-category
                             ' page break is selected. Its label is the group key followed by " 計".
@@ -400,8 +400,8 @@ Partial Public Class FRM_LZ11_001
 
                         '印字モード別のカラム表示
                         '/////////////////////////////////////////////////////
-                        If m_Joken.Tyohyo = TyohyoSyu.Tanaka Then
-                            ' The Tanaka report hides lot columns 3 to 6 and shows valuation
+                        If m_Joken.Tyohyo = TyohyoSyu.Hin Then
+                            ' The Hin report hides lot columns 3 to 6 and shows valuation
                             ' columns 7 and 8. The Lot report does the reverse. Any other report
                             ' type keeps the template's visibility.
                             .Columns(3).Visible = False                                     'ロット番号 

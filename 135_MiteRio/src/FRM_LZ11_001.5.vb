@@ -1,12 +1,6 @@
 Partial Public Class FRM_LZ11_001
     Inherits FRM_COM01_001
 
-    ''' <summary>
-    ''' Width of the repeating area on the per-product sheet. Per-lot uses C_DSN_COLS_LOT.
-    ''' </summary>
-    Private Const C_DSN_COLS_HIN As Int32 = 14
-    Private Const C_DSN_COLS_LOT As Int32 = 10
-
     ''---- 印刷処理用変数群
 
     ''' <summary>

@@ -165,7 +165,7 @@ Partial Public Class FRM_LZ11_001
                             .Cell("**残高重量", 0, PrintRow).Value = drw(i)("ZAN_JUR")
                             .Cell("**残高金額", 0, PrintRow).Value = drw(i)("ZAN_ZEIOFF")
 
-                            If m_Joken.Tyohyo = tyohyo_Tana Then
+                            If m_Joken.Tyohyo = TyohyoSyu.Hin Then
                                 '月次の場合、各単価を出力
                                 .Cell("**棚卸評価法", 0, PrintRow).Value = drw(i)("TANA_HOU")
                                 '在庫金額計算方法5種は残高単価を算出 

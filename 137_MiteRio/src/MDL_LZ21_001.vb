@@ -160,8 +160,8 @@ Module MDL_LZ21_001
 
             ' Display label for the costing method. Any value not listed falls to '標準原価', matching
             ' the ELSE branch in GetZaikoData.
-            strSQL.AppendLine(" CASE M52.TANA_HOU WHEN " & enmTanaHou.Normal & " THEN '最終仕入' WHEN " & enmTanaHou.Heikin & " THEN '倉庫別移動平均'  ")
-            strSQL.AppendLine(" WHEN " & enmTanaHou.GetujiHeikin & " THEN '月別総平均' WHEN " & enmTanaHou.LotGentanka & " THEN 'ﾛｯﾄ原価' WHEN " & enmTanaHou.ZaikoTanka & " THEN '在庫単価' ELSE '標準原価' END AS TANA_HOU, ")
+            strSQL.AppendLine(" CASE M52.TANA_HOU WHEN " & FKDef.genmTanaHou.LastSir & " THEN '最終仕入' WHEN " & FKDef.genmTanaHou.SoukoMovingAvg & " THEN '倉庫別移動平均'  ")
+            strSQL.AppendLine(" WHEN " & FKDef.genmTanaHou.MonthAvg & " THEN '月別総平均' WHEN " & FKDef.genmTanaHou.Lot & " THEN 'ﾛｯﾄ原価' WHEN " & FKDef.genmTanaHou.ZaikoTnk & " THEN '在庫単価' ELSE '標準原価' END AS TANA_HOU, ")
 
 
             ' Products with no stock or no transactions come back as NULL from the LEFT JOINs.
@@ -324,10 +324,10 @@ Module MDL_LZ21_001
             MAX_ROW_COUNT += 1
 
 
-            ' For any setting other than Hinman, the main query must have produced the KAIPAGE
+            ' For any setting other than 0, the main query must have produced the KAIPAGE
             ' columns. That means KaiPage_Hinbnr must be 1 to 6, or this query fails on unknown
             ' columns.
-            If m_Joken.KaiPage_Hinbnr <> enmKaipage.Hinman Then
+            If m_Joken.KaiPage_Hinbnr <> 0 Then
                 strOrderField = strOrderField & ",KAIPAGE_HIN_BNR_CD,KAIPAGE_HIN_BNR_NM"
             End If
 
@@ -395,21 +395,21 @@ Module MDL_LZ21_001
         strSQL.AppendLine("   CASE M52.TANA_HOU  ")
         ' Each warehouse or lot row is rounded before summing. Two rows of 1 at 10.4 give 10 + 10
         ' = 20, not ROUND(20.8) = 21.
-        strSQL.AppendLine("   WHEN " & enmTanaHou.Normal & " THEN SUM(ROUND(Z.SUR * Z.SUR_LAST_TNK,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.LastSir & " THEN SUM(ROUND(Z.SUR * Z.SUR_LAST_TNK,0)) ")
         ' These two methods use the ZEIOFF already carried on the rows. The lot branch computes
         ' that value from lot costs.
-        strSQL.AppendLine("   WHEN " & enmTanaHou.Heikin & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.LotGentanka & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.GetujiHeikin & " THEN SUM(ROUND(Z.SUR * Z.MONTH_AVG_SUR_TNK,0)) ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.ZaikoTanka & " THEN SUM(ROUND(Z.SUR * Z.ZAIKO_TNK_NUKI,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.SoukoMovingAvg & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.Lot & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.MonthAvg & " THEN SUM(ROUND(Z.SUR * Z.MONTH_AVG_SUR_TNK,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.ZaikoTnk & " THEN SUM(ROUND(Z.SUR * Z.ZAIKO_TNK_NUKI,0)) ")
         strSQL.AppendLine("   ELSE SUM(ROUND(Z.SUR * Z.HGEN_TNK_NUKI,0)) END ")
         strSQL.AppendLine("  ELSE ")
         strSQL.AppendLine("   CASE M52.TANA_HOU  ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.Normal & " THEN SUM(ROUND(Z.JUR * Z.JUR_LAST_TNK,0)) ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.Heikin & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.LotGentanka & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.GetujiHeikin & " THEN SUM(ROUND(Z.JUR * Z.MONTH_AVG_JUR_TNK,0)) ")
-        strSQL.AppendLine("   WHEN " & enmTanaHou.ZaikoTanka & " THEN SUM(ROUND(Z.JUR * Z.ZAIKO_JUR_TNK_NUKI,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.LastSir & " THEN SUM(ROUND(Z.JUR * Z.JUR_LAST_TNK,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.SoukoMovingAvg & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.Lot & " THEN SUM(ROUND(Z.ZEIOFF,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.MonthAvg & " THEN SUM(ROUND(Z.JUR * Z.MONTH_AVG_JUR_TNK,0)) ")
+        strSQL.AppendLine("   WHEN " & FKDef.genmTanaHou.ZaikoTnk & " THEN SUM(ROUND(Z.JUR * Z.ZAIKO_JUR_TNK_NUKI,0)) ")
         strSQL.AppendLine("   ELSE SUM(ROUND(Z.JUR * Z.HGEN_JUR_TNK_NUKI,0)) END ")
         strSQL.AppendLine("  END AS ZEIOFF ")
         strSQL.AppendLine("  ")
@@ -517,7 +517,7 @@ Module MDL_LZ21_001
         strSQL.AppendLine(" UH.DEN_YMD >= '" & m_Joken.KijunYmdFr.Replace("'", "''") & "' AND UH.DEN_YMD <= '" & m_Joken.KijunYmdTo.Replace("'", "''") & "' AND ")
 
         ' Only posted slips count. Lines numbered at or above gunyTAX_LAST_LINE_NO are left out.
-        strSQL.AppendLine(" UH.KEIJO_FL = " & enmKeijoFl.KEIJYO & " AND ")
+        strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" UB.LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")
         strSQL.AppendLine(" UB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSQL.AppendLine(" GROUP BY  ")
@@ -545,7 +545,7 @@ Module MDL_LZ21_001
         strSQL.AppendLine(" WHERE  ")
         strSQL.AppendLine(" SH.DEN_YMD >= '" & m_Joken.KijunYmdFr.Replace("'", "''") & "' AND SH.DEN_YMD <= '" & m_Joken.KijunYmdTo.Replace("'", "''") & "' AND ")
 
-        strSQL.AppendLine(" SH.KEIJO_FL = " & enmKeijoFl.KEIJYO & " AND ")
+        strSQL.AppendLine(" SH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
         strSQL.AppendLine(" SB.LINE_NO < " & FK01.gunyTAX_LAST_LINE_NO & " AND ")
         strSQL.AppendLine(" SB.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSQL.AppendLine(" GROUP BY  ")
@@ -676,7 +676,7 @@ Module MDL_LZ21_001
 
         ' If the latest purchase slip is not posted, the product gets no row at all, not an
         ' earlier slip. The caller then falls back to the stock unit price.
-        strSQL.AppendLine(" D31.KEIJO_FL = " & enmKeijoFl.KEIJYO & " AND  ")
+        strSQL.AppendLine(" D31.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND  ")
         strSQL.AppendLine(" R31.DEN_YMD <= '" & PI_KijunYmd.Replace("'", "''") & "' AND R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")
 
         strSQL.AppendLine("  ")
@@ -780,8 +780,8 @@ Module MDL_LZ21_001
         ' Only rows without a lot sequence number, for products that keep stock and are not
         ' lot-managed.
         strSQL.AppendLine(" R31.LOT_RENBAN =0 AND ")
-        strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & enmZaikoYoupurFlg.Use & " AND ")
-        strSQL.AppendLine(" M52.LOT_FL = " & enmLotfl.NoUse & " AND ")
+        strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND ")
+        strSQL.AppendLine(" M52.LOT_FL = " & FKDef.genmLotFl.Normal & " AND ")
 
         ' All adds the R31.HIN_CD range as well as the category and classification filters on M52.
         strSQL.AppendLine(SubMakeSql_Joken(SetWhere))
@@ -894,7 +894,7 @@ Module MDL_LZ21_001
 
         ' Only rows with a lot sequence number, for products that keep stock and are lot-managed.
         strSQL.AppendLine(" R31.LOT_RENBAN <> 0 AND ")
-        strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & enmZaikoYoupurFlg.Use & " AND M52.LOT_FL = " & enmLotfl.Use & " AND ")
+        strSQL.AppendLine(" M52.ZAIKO_YOUHI = " & FKDef.genmZaikoYouhi.Need & " AND M52.LOT_FL = " & FKDef.genmLotFl.Lot & " AND ")
 
         strSQL.AppendLine(SubMakeSql_Joken(SetWhere))
         strSQL.AppendLine(" R31.KAISYA_CD ='" & FK01.gstrKaiCd & "' ")

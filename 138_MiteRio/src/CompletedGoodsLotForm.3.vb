@@ -395,7 +395,7 @@ Partial Public Class CompletedGoodsLotForm
             If txtCtl.ReadOnly = True Then
                 Exit Sub
             End If
-            Dim arrPrdInfo = New List(Of FK03Prd.gtypFK03Prd)
+            Dim arrPrdInfo = New List(Of FK03Prd.ProductionRecord)
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
                     ' Marks the key handled so a space is not typed into the box.

@@ -52,14 +52,14 @@ Partial Public Class CompletedGoodsLotForm
 
     Private Sub cboJoken_DropDownOpening(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Dim strRtn As String = ""
-        Dim frm_cboopen As ConditionSelectForm = Nothing
+        Dim frm_cboopen As FRM_FK12_002 = Nothing
 
         Try
             ' Cancelling stops the built-in list from opening; the ConditionSelectForm dialog
             ' takes its place as the way to pick a condition.
             e.Cancel = True
 
-            frm_cboopen = New ConditionSelectForm(Me.cboJoken.Text, MDL_LZ62_Main.m_defaultJoken)
+            frm_cboopen = New FRM_FK12_002(Me.cboJoken.Text, MDL_LZ62_Main.m_defaultJoken)
             If frm_cboopen.ShowDialog(Me) = DialogResult.OK Then
                 JokenSelectChanged(frm_cboopen.m_SelectedNm)
             End If

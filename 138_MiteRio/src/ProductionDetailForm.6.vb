@@ -589,32 +589,32 @@ PendFC_RetInt:
                 ' Key 1 code and name print only on a new page or a key 1 change. Total rows named
                 ' "計" still show their name.
                 If KeyNmJoken Or PI_PrintKey1 Then
-                    XlsxReport1.Cell("**並べ替え１コード", , cellY).Value = CStr(PI_row("KEY1_CD"))
-                    XlsxReport1.Cell("**並べ替え１名称", , cellY).Value = CStr(PI_row("KEY1_NM"))
+                    XlsxReport1.Cell("**並べ替え１コード", 0, cellY).Value = CStr(PI_row("KEY1_CD"))
+                    XlsxReport1.Cell("**並べ替え１名称", 0, cellY).Value = CStr(PI_row("KEY1_NM"))
                 ElseIf CStr(PI_row("KEY1_NM")) = "計" Then
-                    XlsxReport1.Cell("**並べ替え１名称", , cellY).Value = CStr(PI_row("KEY1_NM"))
+                    XlsxReport1.Cell("**並べ替え１名称", 0, cellY).Value = CStr(PI_row("KEY1_NM"))
                 End If
 
                 If KeyNmJoken Or PI_PrintKey2 Then
-                    XlsxReport1.Cell("**並べ替え２コード", , cellY).Value = CStr(PI_row("KEY2_CD"))
-                    XlsxReport1.Cell("**並べ替え２名称", , cellY).Value = CStr(PI_row("KEY2_NM"))
+                    XlsxReport1.Cell("**並べ替え２コード", 0, cellY).Value = CStr(PI_row("KEY2_CD"))
+                    XlsxReport1.Cell("**並べ替え２名称", 0, cellY).Value = CStr(PI_row("KEY2_NM"))
                 ElseIf CStr(PI_row("KEY2_NM")) = "計" Then
-                    XlsxReport1.Cell("**並べ替え２名称", , cellY).Value = CStr(PI_row("KEY2_NM"))
+                    XlsxReport1.Cell("**並べ替え２名称", 0, cellY).Value = CStr(PI_row("KEY2_NM"))
                 End If
 
-                XlsxReport1.Cell("**並べ替え３コード", , cellY).Value = CStr(PI_row("KEY3_CD"))
-                XlsxReport1.Cell("**並べ替え３名称", , cellY).Value = CStr(PI_row("KEY3_NM"))
+                XlsxReport1.Cell("**並べ替え３コード", 0, cellY).Value = CStr(PI_row("KEY3_CD"))
+                XlsxReport1.Cell("**並べ替え３名称", 0, cellY).Value = CStr(PI_row("KEY3_NM"))
 
-                XlsxReport1.Cell("**数量", , cellY).Attr.Format = gstrFmtSurSyosuDisp
-                XlsxReport1.Cell("**数量", , cellY).Value = PI_row("SUR")
-                XlsxReport1.Cell("**金額", , cellY).Attr.Format = "#,##0"
-                XlsxReport1.Cell("**金額", , cellY).Value = PI_row("TARGET_KIN")
+                XlsxReport1.Cell("**数量", 0, cellY).Attr.Format = gstrFmtSurSyosuDisp
+                XlsxReport1.Cell("**数量", 0, cellY).Value = PI_row("SUR")
+                XlsxReport1.Cell("**金額", 0, cellY).Attr.Format = "#,##0"
+                XlsxReport1.Cell("**金額", 0, cellY).Value = PI_row("TARGET_KIN")
 
                 ' A "計" in key 1 or key 2 marks a total row. Quantity gets a double underline and
                 ' amount a single one.
                 If CStr(PI_row("KEY1_NM")) = "計" Or CStr(PI_row("KEY2_NM")) = "計" Then
-                    XlsxReport1.Cell("**数量", , cellY).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.UnderLineDouble
-                    XlsxReport1.Cell("**金額", , cellY).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.UnderLine
+                    XlsxReport1.Cell("**数量", 0, cellY).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.UnderLineDouble
+                    XlsxReport1.Cell("**金額", 0, cellY).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.UnderLine
                 End If
 
             End With

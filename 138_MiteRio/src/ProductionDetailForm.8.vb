@@ -730,7 +730,7 @@ Partial Public Class ProductionDetailForm
     Private Sub cboJoken_DropDownOpening(ByVal sender As System.Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         Const FUNCTION_NAME As String = "cboJoken_DropDownOpening"
         Dim strMsg As String = ""    '戻りメッセージ
-        Dim frmDropDown As ConditionSelectForm = Nothing
+        Dim frmDropDown As FRM_FK12_002 = Nothing
 
         ' e.Cancel is set so the combo's own list never opens. The selection dialog takes its
         ' place.
@@ -738,7 +738,7 @@ Partial Public Class ProductionDetailForm
             'デフォルトはドロップダウンを閉じる
             e.Cancel = True
 
-            frmDropDown = New ConditionSelectForm(cboJoken.Text, m_defaultJoken)
+            frmDropDown = New FRM_FK12_002(cboJoken.Text, m_defaultJoken)
 
             '2010/06/02 表示箇所を統一
             If frmDropDown.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then

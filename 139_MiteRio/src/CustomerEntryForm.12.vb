@@ -221,7 +221,7 @@ Partial Public Class CustomerEntryForm
 
     End Sub
 
-    Private Sub txtEigTntCd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtEigTntCd.KeyDown, txtSeqskCd.KeyDown
+    Private Sub txtEigTntCd_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtEigTntCd.KeyDown, SequenceCodeBox.KeyDown
         If e.KeyCode = Keys.Enter Then
             If CType(sender, Control).Text = "" Then
                 ' An empty code box opens the lookup as if F4 were pressed. Otherwise focus moves

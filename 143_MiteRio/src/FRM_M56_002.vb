@@ -19,9 +19,9 @@ Public Class FRM_M56_002
             Call SetShortcuts(Me, GcShortcut1, Nothing, True)
             btnPreview.Visible = False
             btnPrint.Visible = False
-            ' GetTypeFromProgID returns Nothing when Excel is not registered on the machine. In
+            ' Type.GetType returns Nothing when the Excel class cannot be found. In
             ' that case only text export stays available.
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
             If m_ExcelType Is Nothing Then
                 btnExcel.Enabled = False
             End If
@@ -72,7 +72,7 @@ Public Class FRM_M56_002
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles _
         btnExcel.Click, btnText.Click
         Dim strMsg As String = ""
-        Dim frmKoumokuSel As FRM_FK09_001 = Nothing
+        Dim frmKoumokuSel As MasterOutputForm = Nothing
         Try
             ' Customer and product codes are required. The delivery destination may be left empty.
             If txtTokskCd.Text = "" Then
@@ -96,9 +96,9 @@ Public Class FRM_M56_002
             ' Both buttons share this handler and are told apart by the control Name, so renaming
             ' btnExcel in the designer would silently send Excel clicks down the text path.
             If CType(sender, Control).Name = "btnExcel" Then
-                frmKoumokuSel = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "数量別売上単価")
+                frmKoumokuSel = New MasterOutputForm(MstDef.defMstOutListType.Excel, "数量別売上単価")
             Else
-                frmKoumokuSel = New FRM_FK09_001(MstDef.defMstOutListType.Text, "数量別売上単価")
+                frmKoumokuSel = New MasterOutputForm(MstDef.defMstOutListType.Text, "数量別売上単価")
             End If
             '出力項目（リスト）を作成
             CreateKoumokuList(frmKoumokuSel.m_List)
@@ -134,7 +134,7 @@ Public Class FRM_M56_002
                 End If
             Else
                 If MakeTxt(frmKoumokuSel.m_SelCol, frmKoumokuSel.m_FileName, _
-                    frmKoumokuSel.m_ColTitle, frmKoumokuSel.m_Kugiri, frmKoumokuSel.m_Kakomi, strMsg) < 0 Then
+                    frmKoumokuSel.m_ColTitle, frmKoumokuSel.Delimiter, frmKoumokuSel.m_Kakomi, strMsg) < 0 Then
                     Exit Try
                 End If
                 ' Only the text path reports success here. The Excel path shows nothing on

@@ -7,8 +7,8 @@ Imports Xunit
 
 ''' <summary>
 ''' 伝票処理が頼る共通モジュールの規則：Com07 の丸めと税の分離、MstDef の区分リスト、
-''' FK07 の伝区リスト、FK08 の売上単価の探索順。
-''' FK07/FK08 は SQL Server の代替（127.0.0.1、既定ポート 1433、MSSQL_PORT で変更）に
+''' FK07 の伝区リスト、FK08 の売上単価の探索順、FK20 の売掛残高。
+''' FK07/FK08/FK20 は SQL Server の代替（127.0.0.1、既定ポート 1433、MSSQL_PORT で変更）に
 ''' テスト会社 ZT99 の行を入れて読み、後で消す。FK01 のグローバル変数を使うのでコレクション "FK01"。
 ''' </summary>
 <Collection("FK01")>
@@ -37,7 +37,7 @@ Public Class SharedRulesTests
     End Sub
 
     Private Sub Cleanup()
-        For Each tbl As String In {"C06_DENKU", "M54_TOKSK_HIN_TNK", "M56_T_N_HIN_SUR_TNK"}
+        For Each tbl As String In {"C06_DENKU", "M54_TOKSK_HIN_TNK", "M56_T_N_HIN_SUR_TNK", "M63_SEQSK_ZAN", "R11_URINYUKN"}
             Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @p0", 0, New SqlParameter("@p0", C_KAISYA)))
         Next
     End Sub
@@ -150,5 +150,24 @@ Public Class SharedRulesTests
         Assert.Equal(0, FK08.GetUriTnk(arg, "", HIN, "S", 12D, 0D, 0D, tnk, src, FKDef.genmKakerituYouhi.Need))
         Assert.Equal(1000.56D, tnk)
         Assert.Equal(FK08.FK08GetUriTnk_SorceTable.TokHinTnk, src)
+    End Sub
+
+    <Fact>
+    Public Sub UrikakeZan_OpeningPlusPostedMovementAfterTheCutOff()
+        Const SEQ As String = "ZTS1"
+        Insert("M63_SEQSK_ZAN", "SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN", SEQ, "20260331", 500000D)
+        ' 入金の伝区（売掛に効く）
+        Insert("C06_DENKU", "DEN_BNR_CD, DENKU_CD, URIK_FUGO, SIYO_KBN", "6", "610", 1, 1)
+        Const COLS As String = "SEQSK_CD, DEN_YMD, DEN_BNR_CD, DENKU_CD, KEIJO_FL, DATA_NO, ZEIOFF, ZEI, IKKATUZEI"
+        Insert("R11_URINYUKN", COLS, SEQ, "20260331", "5", "991", 1, 1, 70000D, 7000D, 7000D)   '締日当日：期首に含まれる
+        Insert("R11_URINYUKN", COLS, SEQ, "20260410", "5", "991", 1, 2, 100000D, 8000D, 10000D) '売上：一括税で
+        Insert("R11_URINYUKN", COLS, SEQ, "20260420", "6", "610", 1, 3, -50000D, 0D, 0D)        '入金
+        Insert("R11_URINYUKN", COLS, SEQ, "20260425", "5", "991", 0, 4, 30000D, 3000D, 3000D)   '未計上
+        Insert("R11_URINYUKN", COLS, SEQ, "20260510", "5", "991", 1, 5, 20000D, 2000D, 2000D)   '集計日より後
+
+        Dim kin As Decimal, msg As String = ""
+        Assert.Equal(0, FK20.GetUrikakeZanGak(SEQ, "20260430", kin, msg))
+        Assert.Equal("", msg)
+        Assert.Equal(500000D + 110000D - 50000D, kin)
     End Sub
 End Class
