@@ -67,6 +67,21 @@ Public Class Ctl_GcColorDate
         End Get
     End Property
 
+    ''' <summary>
+    ''' 日付を yyyyMMdd で（空は ""）。画面には yyyy/MM/dd で出し、呼び出し側は 8 桁の日付文字列として
+    ''' 比べ・保存し、Com06_DayFmt で / 付きに直す。yyyyMMdd と yyyy/MM/dd のどちらでも設定できる。
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Overrides Property Text As String
+        Get
+            If Not Me.Value.HasValue Then Return ""
+            Return Me.Value.Value.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
+        End Get
+        Set(value As String)
+            MyBase.Text = value
+        End Set
+    End Property
+
     ''' <summary>カレンダーを開いているか</summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Property DroppedDown As Boolean
