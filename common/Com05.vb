@@ -32,14 +32,15 @@ Public Module Com05
 
     ''' <summary>
     ''' INI ファイルから値を読む。ファイル・セクション・キーがなければ空文字を返す。
+    ''' 呼び出し側は 0 のときだけ読んだ値を使うので、キーがないときは 15（該当なし）を返す。
     ''' </summary>
-    ''' <returns>0=正常、負数=読み込み失敗（m_errCom05 に内容）</returns>
+    ''' <returns>0=正常、15=ファイル・キーなし（空文字）、負数=読み込み失敗（m_errCom05 に内容）</returns>
     Public Function Com05_IniGet(ByVal PI_FileNm As String, ByVal PI_Section As String, ByVal PI_Key As String, ByRef PO_Value As String) As Integer
         PO_Value = ""
         m_errCom05 = ""
         Try
             If PI_FileNm Is Nothing OrElse PI_FileNm = "" OrElse Not File.Exists(PI_FileNm) Then
-                Return 0
+                Return 15
             End If
             Dim enc As Encoding = Nothing
             Dim lines As List(Of String) = ReadIniLines(PI_FileNm, enc)
@@ -58,7 +59,7 @@ Public Module Com05
                     End If
                 End If
             Next
-            Return 0
+            Return 15
         Catch ex As Exception
             m_errCom05 = ex.Message
             Return -1

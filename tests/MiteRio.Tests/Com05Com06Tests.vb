@@ -14,8 +14,8 @@ Public Class Com05Com06Tests
         Dim ini As String = Path.Combine(Path.GetTempPath(), "Com05Tests_" & Guid.NewGuid.ToString("N") & ".ini")
         Try
             Dim v As String = "x"
-            ' ファイルがなければ 0 と空文字
-            Assert.Equal(0, Com05.Com05_IniGet(ini, "FRM_D11_001", "WindowState", v))
+            ' ファイルがなければ 15（該当なし）と空文字
+            Assert.Equal(15, Com05.Com05_IniGet(ini, "FRM_D11_001", "WindowState", v))
             Assert.Equal("", v)
 
             Assert.Equal(0, Com05.Com05_IniSet(ini, "FRM_D11_001", "WindowState", "2"))
@@ -27,7 +27,7 @@ Public Class Com05Com06Tests
             Assert.Equal("0", v)
             Com05.Com05_IniGet(ini, "FRM_D11_001", "ZenkaiPrinterName", v)
             Assert.Equal("プリンタ1", v)
-            Com05.Com05_IniGet(ini, "FRM_D11_001", "GamenWidth", v)
+            Assert.Equal(15, Com05.Com05_IniGet(ini, "FRM_D11_001", "GamenWidth", v))
             Assert.Equal("", v)
             Assert.Equal({"[FRM_D11_001]", "WindowState=0", "ZenkaiPrinterName=プリンタ1", "", "[KAISYA]", "CODE=0001"},
                          File.ReadAllLines(ini, Encoding.GetEncoding(932)))
