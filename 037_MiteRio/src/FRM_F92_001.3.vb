@@ -57,8 +57,8 @@ Partial Public Class FRM_F92_001
                     ' Column 1 gets the status code and column 2 its label. These labels must
                     ' match MakeSentakuList. For an unknown status, column 1 keeps its value and
                     ' the label is blank.
-                    If m_WRRenkeiData(i).RenkeiKbn = genmWRRenkeiKbn.Mirenkei Then
-                        sv.Cells(i, 1).Text = genmWRRenkeiKbn.Mirenkei
+                    If m_WRRenkeiData(i).RenkeiKbn = genmWRRenkeiKbn.Mi Then
+                        sv.Cells(i, 1).Text = genmWRRenkeiKbn.Mi
                         sv.Cells(i, 2).Text = "未連携"
                     ElseIf m_WRRenkeiData(i).RenkeiKbn = genmWRRenkeiKbn.Sumi Then
                         sv.Cells(i, 1).Text = genmWRRenkeiKbn.Sumi
@@ -82,8 +82,8 @@ Partial Public Class FRM_F92_001
                     If m_WRRenkeiData(i).UserName = "" Then
                         sv.Cells(i, 9).Text = ""
                         sv.Cells(i, 10).Text = ""
-                    ElseIf m_WRRenkeiData(i).TOKSK_SIYOKBN = genmWRRiyoKbn.Teishi Then
-                        sv.Cells(i, 9).Text = genmWRRiyoKbn.Teishi
+                    ElseIf m_WRRenkeiData(i).TOKSK_SIYOKBN = genmWRRiyoKbn.Teisi Then
+                        sv.Cells(i, 9).Text = genmWRRiyoKbn.Teisi
                         sv.Cells(i, 10).Text = "停止中"
                     ElseIf m_WRRenkeiData(i).TOKSK_SIYOKBN = genmWRRiyoKbn.Riyou Then
                         sv.Cells(i, 9).Text = genmWRRiyoKbn.Riyou
@@ -178,7 +178,7 @@ Partial Public Class FRM_F92_001
                     rktyp.KousinSiji = defKousin.Upd
                 End If
 
-                If rktyp.KousinSiji = defKousin.Non Then
+                If rktyp.KousinSiji = defKousin.Skip Then
 
                     '手の施しようがない
 
@@ -207,7 +207,7 @@ Partial Public Class FRM_F92_001
                         rktyp.TOKSK_RM = sv.Cells(i, 12).Text
 
                         Select Case rktyp.KousinSiji
-                            Case defKousin.Non
+                            Case defKousin.Skip
                             Case defKousin.Upd
                                 ' The log entry is written when the row is collected, before any
                                 ' write. It is therefore logged even if the update is later
@@ -238,7 +238,7 @@ Partial Public Class FRM_F92_001
                         End If
 
                         Select Case rktyp.KousinSiji
-                            Case defKousin.Non
+                            Case defKousin.Skip
                             Case defKousin.Upd
                                 FK01_WriteOpeLog("登録", "更新, 得意先コード:" & rktyp.TOKSK_CD)
                         End Select
@@ -508,14 +508,14 @@ Partial Public Class FRM_F92_001
                 Dim wTyp As CLS_M32_Toksk.gtypToksk = PI_WriteData(i)
 
                 Select Case wTyp.KousinSiji
-                    Case defKousin.Non
+                    Case defKousin.Skip
                     Case defKousin.Upd
 
                         If Update_M32_TOKSK(wTyp, PO_ErrMsg) <> 0 Then
                             Exit Function
                         End If
 
-                    Case defKousin.Ins
+                    Case defKousin.Add
                 End Select
 
             Next
@@ -689,7 +689,7 @@ Partial Public Class FRM_F92_001
             .Clear()
             Dim selTyp As gtypValList
 
-            selTyp.value = genmWRRenkeiKbn.Mirenkei
+            selTyp.value = genmWRRenkeiKbn.Mi
             selTyp.nm = "未連携"
             .Add(selTyp)
 

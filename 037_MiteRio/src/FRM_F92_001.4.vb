@@ -38,7 +38,7 @@ Partial Public Class FRM_F92_001
                 ElseIf Me.radRiyoKbn_Teisi.Checked Then
                     .WRSiyoKbn = FKDef.genmWRRiyoKbn.TeiSi
                 ElseIf Me.radRiyoKbn_Riyo.Checked Then
-                    .WRSiyoKbn = FKDef.genmWRRiyoKbn.Riyo
+                    .WRSiyoKbn = FKDef.genmWRRiyoKbn.Riyou
                 End If
                 .MailAddress = Me.txtMailAddress_Main.Text.Trim
                 .AccountNm = Me.txtAccountNm.Text.Trim

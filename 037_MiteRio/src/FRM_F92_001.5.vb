@@ -257,7 +257,7 @@ Partial Public Class FRM_F92_001
                                         Function(s, c, h, a) True
 
                                     Select Case m_WRMailInfo.MAIL_SECURITY
-                                        Case MstDef.defSecurity.Tls
+                                        Case 1
                                             smtpMail.Connect(m_WRMailInfo.SMTP_SERVER, m_WRMailInfo.MAIL_PORT, MailKit.Security.SecureSocketOptions.SslOnConnect)
                                         Case Else
                                             smtpMail.Connect(m_WRMailInfo.SMTP_SERVER, m_WRMailInfo.MAIL_PORT, MailKit.Security.SecureSocketOptions.StartTls)
@@ -481,7 +481,7 @@ Ng_Next:
                                         Function(s, c, h, a) True
 
                                     Select Case m_WRMailInfo.MAIL_SECURITY
-                                        Case MstDef.defSecurity.Tls
+                                        Case 1
                                             smtpMail.Connect(m_WRMailInfo.SMTP_SERVER, m_WRMailInfo.MAIL_PORT, MailKit.Security.SecureSocketOptions.SslOnConnect)
                                         Case Else
                                             smtpMail.Connect(m_WRMailInfo.SMTP_SERVER, m_WRMailInfo.MAIL_PORT, MailKit.Security.SecureSocketOptions.StartTls)

@@ -31,13 +31,13 @@ Partial Public Class FRM_F92_001
                 ' And does not short-circuit, so CInt runs on every row, including rows that have
                 ' a Mode. A blank or non-numeric Kbn_Miu throws, which stops the loop. Rows
                 ' already changed stay changed, and the editor is not reopened.
-                If spdMaster_Sheet1.Cells(i, TXP.Mode).Text = "" And CInt(spdMaster_Sheet1.Cells(i, TXP.Kbn_Miu).Text) = 0 Then
+                If spdMaster_Sheet1.Cells(i, enmCol.HenkoFlg).Text = "" And CInt(spdMaster_Sheet1.Cells(i, enmCol.RenkeiKbn).Text) = 0 Then
                     ' Only unlinked rows with no Mode are marked as changed. Rows that are already
                     ' linked keep their Henkou and header colour.
-                    SetCellValue_String(spdMaster_Sheet1, i, TXP.Henkou, "1", False)
+                    SetCellValue_String(spdMaster_Sheet1, i, enmCol.HenkoFlg, "1", False)
                     spdMaster_Sheet1.RowHeader.Rows(i).BackColor = FK01.gcolorChangeRow    '変更の場合、背景色を変更
-                    SetCellValue_String(spdMaster_Sheet1, i, TXP.Kbn_Miu, 1, False)
-                    SetCellValue_String(spdMaster_Sheet1, i, TXP.Kbn_Miu_Msg, "連携", False)
+                    SetCellValue_String(spdMaster_Sheet1, i, enmCol.RenkeiKbn, 1, False)
+                    SetCellValue_String(spdMaster_Sheet1, i, enmCol.RenkeiKbnNm, "連携", False)
                 End If
             Next
 
@@ -73,11 +73,11 @@ Partial Public Class FRM_F92_001
             For i As Integer = 0 To spdMaster_Sheet1.RowCount - 1
                 ' The same rule as bulk linking applies: Kbn_Miu must parse as an integer on every
                 ' row.
-                If spdMaster_Sheet1.Cells(i, TXP.Mode).Text = "" And CInt(spdMaster_Sheet1.Cells(i, TXP.Kbn_Miu).Text) = 1 Then
-                    SetCellValue_String(spdMaster_Sheet1, i, TXP.Henkou, "1", False)
+                If spdMaster_Sheet1.Cells(i, enmCol.HenkoFlg).Text = "" And CInt(spdMaster_Sheet1.Cells(i, enmCol.RenkeiKbn).Text) = 1 Then
+                    SetCellValue_String(spdMaster_Sheet1, i, enmCol.HenkoFlg, "1", False)
                     spdMaster_Sheet1.RowHeader.Rows(i).BackColor = FK01.gcolorChangeRow    '変更の場合、背景色を変更
-                    SetCellValue_String(spdMaster_Sheet1, i, TXP.Kbn_Miu, 0, False)
-                    SetCellValue_String(spdMaster_Sheet1, i, TXP.Kbn_Miu_Msg, "未連携", False)
+                    SetCellValue_String(spdMaster_Sheet1, i, enmCol.RenkeiKbn, 0, False)
+                    SetCellValue_String(spdMaster_Sheet1, i, enmCol.RenkeiKbnNm, "未連携", False)
                 End If
             Next
 

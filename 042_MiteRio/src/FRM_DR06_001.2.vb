@@ -25,40 +25,8 @@ Partial Public Class FRM_DR06_001
         RaiseEvent AfterBgwKick(Me)
     End Sub
 
-    Protected m_TukaLst As System.Collections.Generic.List(Of MDL_FK25.gtypFK25Tuka) = New List(Of MDL_FK25.gtypFK25Tuka)
-    ''' <summary>
-    ''' In a Structure, members declared with Dim are Public too, so every field here is reachable
-    ''' from outside.
-    ''' </summary>
-    Protected Structure typHd
-        Dim sRenkeiNo As String
-        Dim dSyoriYM As Decimal
-        Dim sZeigakuKeisan As String
-        Public sTekiyou As String
-        Dim sTokuiCd As String
-        Dim sTokuiNm1 As String
-        Public sTokuiNm2 As String
-        Public sSyanaiTantou As String
-        Dim dGenkinZei As Decimal
-        Dim dKakeZei As Decimal
-        Dim sTantoNm As String
-        Public sTantoTEL As String
-        Public sTantoFAX As String
-        Dim dNebikiSum As Decimal
-        Dim dZeiOffSum As Decimal
-        Dim dGokei As Decimal
-        Dim dGokeiGaika As Decimal
-        Public sToukiKbn As String
-        Public sDenpyouKbn As String
-        Public sMitNo As String
-        Public sMemo As String
-        Public sMntPgId As String
-        Public sMntPcNm As String
-        Public sTokuisakiKaisyaCD As String
-        Public sTokuisakiBusyoCD As String
-        Public sToukiGoukei As String
-    End Structure
-    Protected m_Rireki As System.Collections.Generic.List(Of typHd) = New List(Of typHd)
+    Private m_TukaLst As System.Collections.Generic.List(Of MDL_FK25.gtypFK25Tuka) = New List(Of MDL_FK25.gtypFK25Tuka)
+    Private m_Rireki As System.Collections.Generic.List(Of typHd) = New List(Of typHd)
 
     Public Sub New()
         ' この呼び出しは、Windows フォーム デザイナに必要です。

@@ -234,7 +234,7 @@ Partial Public Class FRM_DR06_001
                     Case FKDef.genmLogKbn.Delete
                         .Text = "削除前"
                         .ForeColor = Color.Red
-                    Case FKDef.genmLogKbn.Original
+                    Case FKDef.genmLogKbn.Cur
                         .Text = "現在"
                         .ForeColor = Color.Black
                     Case Else

@@ -68,10 +68,10 @@ Public Class FRM_DL43_001
 #Region "フォームロード、アンロード"
 
     Public Sub New()
+        MyBase.New()
         Dim strMsg As String = ""
         Dim strTmp As String = ""
         ' この呼び出しは、Windows フォーム デザイナで必要です。
-        MyBase.New()
         Me.InitializeComponent()
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         Try

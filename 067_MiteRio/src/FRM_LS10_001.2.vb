@@ -21,14 +21,6 @@ Partial Public Class FRM_LS10_001
         Kekka
     End Enum
 
-    Private Enum colIdx
-        chk
-        KaisyuUmu
-        SihskCd
-        SirskBnr
-        SihskRm
-    End Enum
-
     Private m_SelLst As New List(Of typResult)
 
     ''' <summary>
@@ -38,17 +30,6 @@ Partial Public Class FRM_LS10_001
 
     Private m_sHinSyuCd_Zei As String = ""
 
-    Private Structure typResult
-
-        Dim SIHSK_CD As String
-        Dim SIHSK_RM As String
-        Dim SIR_KAKT_KIGYOU_CD As String
-        Dim SIR_KAKT_SISYA_CD As String
-        Dim HIN_SYU_CD As String
-        Dim SIRSK_BNR_FR As String
-        Dim SIRSK_BNR_TO As String
-
-    End Structure
 
     '-------------------------------------------------------------------------------
     ' 機能：コンストラクタ
@@ -114,12 +95,8 @@ Partial Public Class FRM_LS10_001
                 .DataAutoSizeColumns = False
 
                 ' The count must equal the number of colIdx members. RestoreColWidth and
-                ' SaveColWidth loop from chk to SihskRm by index.
+                ' SaveColWidth loop from SIHSK_CD to SHA_SIM_YMD by index.
                 .ColumnCount = 5
-
-                ' SirskBnr stays hidden. RestoreColWidth skips it, but SaveColWidth still writes
-                ' its width.
-                .Columns(colIdx.SirskBnr).Visible = False
 
                 ' The grid starts empty with no data source.
                 .DataSource = Nothing
@@ -712,7 +689,7 @@ Partial Public Class FRM_LS10_001
 
             ' This relies on the colIdx values being contiguous from 0 and equal to the Spread
             ' column indexes.
-            For Idx As Integer = colIdx.chk To colIdx.SihskRm
+            For Idx As Integer = colIdx.SIHSK_CD To colIdx.SHA_SIM_YMD
                 With spd1_Main.Columns(Idx)
                     If .Visible = True Then
                         '同一PGの前回起動時に一時保存した列幅を復元
@@ -741,7 +718,7 @@ Partial Public Class FRM_LS10_001
     End Sub
     Private Sub SaveColWidth()
 
-        For Idx As Integer = colIdx.chk To colIdx.SihskRm
+        For Idx As Integer = colIdx.SIHSK_CD To colIdx.SHA_SIM_YMD
             ' This loop has no Try of its own. An exception here ends the FormClosing saves that
             ' follow.
             Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(Idx, colIdx).ToString, spd1_Main.Columns(Idx).Width)

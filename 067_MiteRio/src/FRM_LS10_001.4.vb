@@ -246,11 +246,11 @@ Partial Public Class FRM_LS10_001
             spd1_Main.RowCount = m_Result.Length
             For i As Integer = 0 To m_Result.Length - 1
 
-                SpdComm.SetCellValue_String(spd1_Main, i, ColData_MainSpread.SihskCd, m_Result(i).SIHSK_CD)
-                SpdComm.SetCellValue_String(spd1_Main, i, ColData_MainSpread.SihskNm1, m_Result(i).SIHSK_NM1)
-                SpdComm.SetCellValue_String(spd1_Main, i, ColData_MainSpread.SihskNm2, m_Result(i).SIHSK_NM2)
-                SpdComm.SetCellValue_Integer(spd1_Main, i, ColData_MainSpread.DenpCnt, m_Result(i).DENPYO_CNT)
-                SpdComm.SetCellValue_String(spd1_Main, i, ColData_MainSpread.SimeDay, Com06.Com06_DayFmt(Com06.Com06_99toDD(m_Result(i).SHA_SIM_YMD)))
+                SpdComm.SetCellValue_String(spd1_Main, i, colIdx.SIHSK_CD, m_Result(i).SIHSK_CD)
+                SpdComm.SetCellValue_String(spd1_Main, i, colIdx.SIHSK_NM1, m_Result(i).SIHSK_NM1)
+                SpdComm.SetCellValue_String(spd1_Main, i, colIdx.SIHSK_NM2, m_Result(i).SIHSK_NM2)
+                SpdComm.SetCellValue_Integer(spd1_Main, i, colIdx.DENPYO_CNT, m_Result(i).DENPYO_CNT)
+                SpdComm.SetCellValue_String(spd1_Main, i, colIdx.SHA_SIM_YMD, Com06.Com06_DayFmt(Com06.Com06_99toDD(m_Result(i).SHA_SIM_YMD)))
                 ' Compares the dates as strings, which orders them correctly only while both have
                 ' the same fixed-width digit form. Rows whose last closing date is on or after the
                 ' entered date are shown in OrangeRed.

@@ -178,9 +178,9 @@ Partial Public Class FRM_LS10_001
                 strSQLw.AppendLine(" WK.TANID = '" + gstrTanmatu + "' AND ")
                 strSQLw.AppendLine(" SH.SIME_YMD = '" + Com06_DDto99(txtSimeYmd.Text) + "' AND ")
                 If txtKariSimeYmd.Value IsNot Nothing Then strSQLw.AppendLine(" SH.DEN_YMD <= '" + txtKariSimeYmd.Text + "' AND ")
-                strSQLw.AppendLine(" SH.TAX_PROC_FL = " + CStr(CLS_D31_Sir.enmTaxProcFl.zeikomiZan) + " AND ")
+                strSQLw.AppendLine(" SH.TAX_PROC_FL = " + CStr(FKDef.genmTaxProcFl.SeiqSoto) + " AND ")
                 strSQLw.AppendLine(" SH.GENKAKE_FL IN (" + CStr(FKDef.genmGenKakeFl.Kake) + ") AND ")
-                strSQLw.AppendLine(" SH.KEIJO_FL = " + CStr(enmKeijoFl.zumi) + " AND ")
+                strSQLw.AppendLine(" SH.KEIJO_FL = " + CStr(FKDef.genmKeijoFl.Sumi) + " AND ")
                 strSQLw.AppendLine(" SB.LINE_NO < " + (CStr(gunyTAX_LAST_LINE_NO)) + " AND ")
                 strSQLw.AppendLine(" WK.KAISYA_CD = '" + gstrKaiCd + "' ")
                 strSQLw.AppendLine("GROUP BY ")
@@ -251,8 +251,8 @@ Partial Public Class FRM_LS10_001
                 If i = 1 Then strSQLw.AppendLine(" ,")
 
                 strSQLw.AppendLine(" IKKATUZEI" + strSuf + " = (CASE TAX_HSU_FL")
-                strSQLw.AppendLine(" WHEN " + CStr(gcPub.C_NUM_1) + " THEN ( ROUND(ROUND( (ZEIOFF" + strSuf + " * ZEIRIT / 100.0000) + (0.99) * SIGN(ZEIOFF" + strSuf + " * ZEIRIT / 100.0000), 2),0,1))  ")
-                strSQLw.AppendLine(" WHEN " + CStr(gcPub.C_NUM_0) + " THEN ( ROUND( (ZEIOFF" + strSuf + " * ZEIRIT / 100.0000) , 0, 1) )  ")
+                strSQLw.AppendLine(" WHEN " + CStr(FKDef.genmTaxHsuFl.Up) + " THEN ( ROUND(ROUND( (ZEIOFF" + strSuf + " * ZEIRIT / 100.0000) + (0.99) * SIGN(ZEIOFF" + strSuf + " * ZEIRIT / 100.0000), 2),0,1))  ")
+                strSQLw.AppendLine(" WHEN " + CStr(FKDef.genmTaxHsuFl.Down) + " THEN ( ROUND( (ZEIOFF" + strSuf + " * ZEIRIT / 100.0000) , 0, 1) )  ")
                 strSQLw.AppendLine(" ELSE ( ROUND( (ZEIOFF" + strSuf + " * ZEIRIT / 100.0000) , 0) ) END) ")
             Next
 
@@ -342,7 +342,7 @@ Partial Public Class FRM_LS10_001
                 GoTo Proc_End
             End If
 
-            intRtn = gcPub.C_INT_SUCCESS
+            intRtn = RTN_OK
 
         Catch ex As Exception
             Dim objStFrm As StackFrame
@@ -416,14 +416,14 @@ Proc_End:
             'まず既存データを削除する
             RtnSts = m_clsSir.GetDenpyoLst(typSihHd, PO_ErrMsg, True)
             Select Case RtnSts
-                Case gcPub.C_INT_SUCCESS
+                Case RTN_OK
                     For i = 0 To typSihHd.Count - 1
                         sirHd = typSihHd(i).Clone()
 
                         sirHd.KousinSiji = enmKouSiji.Del
 
                         RtnSts = m_clsSir.DeleteOneDenpyo_IkkatuZei(sirHd, PI_MntYmd, False, PO_ErrMsg, False)
-                        If RtnSts <> gcPub.C_INT_SUCCESS Then GoTo Proc_End
+                        If RtnSts <> RTN_OK Then GoTo Proc_End
 
                     Next
 
@@ -487,7 +487,7 @@ Proc_End:
 
                         'ヘッダー部
                         RtnSts = MakeSirStruct_Hd(m_SelLst(intSihLoop), genmGenKakeFl.Kake, sirHd, PO_ErrMsg)
-                        If RtnSts <> gcPub.C_INT_SUCCESS Then GoTo Proc_End
+                        If RtnSts <> RTN_OK Then GoTo Proc_End
 
                         '取得件数分ループし、データを登録していく
                         For i = 0 To drs.Length - 1
@@ -507,12 +507,12 @@ Proc_End:
                                     tyBdZeiLine.ZEIRIT = CInt(drs(i)("ZEIRIT"))
                                     tyBdZeiLine.ZEI = CDec(drs(i)("HASU_ZEI_MIHA"))
                                     tyBdZeiLine.IKKATUZEI = CDec(drs(i)("IKKATUZEI_MIHA"))
-                                    tyBdZeiLine.KAIK_IKKATUZEI = gcPub.C_NUM_0
+                                    tyBdZeiLine.KAIK_IKKATUZEI = 0
                                     tyBdZeiLine.MIHA_IKKATUZEI = CDec(drs(i)("IKKATUZEI_MIHA"))
 
                                     '明細部
                                     RtnSts = MakeSirStruct_Bd(m_SelLst(intSihLoop), genmGenKakeFl.Kake, "997", intBdLine, intLastLine, tyBdZeiLine, sirHd, PO_ErrMsg)
-                                    If RtnSts <> gcPub.C_INT_SUCCESS Then GoTo Proc_End
+                                    If RtnSts <> RTN_OK Then GoTo Proc_End
 
                                 ElseIf CDec(drs(i)("IKKATUZEI_MIHA")) = 0 AndAlso CDec(drs(i)("HASU_ZEI_MIHA")) = 0 Then
                                     '買掛のみ
@@ -524,11 +524,11 @@ Proc_End:
                                     tyBdZeiLine.ZEI = CDec(drs(i)("HASU_ZEI_KAIK"))
                                     tyBdZeiLine.IKKATUZEI = CDec(drs(i)("IKKATUZEI_KAIK"))
                                     tyBdZeiLine.KAIK_IKKATUZEI = CDec(drs(i)("IKKATUZEI_KAIK"))
-                                    tyBdZeiLine.MIHA_IKKATUZEI = gcPub.C_NUM_0
+                                    tyBdZeiLine.MIHA_IKKATUZEI = 0
 
                                     '明細部
                                     RtnSts = MakeSirStruct_Bd(m_SelLst(intSihLoop), genmGenKakeFl.Kake, "995", intBdLine, intLastLine, tyBdZeiLine, sirHd, PO_ErrMsg)
-                                    If RtnSts <> gcPub.C_INT_SUCCESS Then GoTo Proc_End
+                                    If RtnSts <> RTN_OK Then GoTo Proc_End
 
                                 Else
                                     '両方ある時
@@ -550,7 +550,7 @@ Proc_End:
                                             tyBdZeiLine.ZEI = CDec(drs(i)("HASU_ZEI_KAIK"))
                                             tyBdZeiLine.IKKATUZEI = CDec(drs(i)("IKKATUZEI_KAIK"))
                                             tyBdZeiLine.KAIK_IKKATUZEI = CDec(drs(i)("IKKATUZEI_KAIK"))
-                                            tyBdZeiLine.MIHA_IKKATUZEI = gcPub.C_NUM_0
+                                            tyBdZeiLine.MIHA_IKKATUZEI = 0
 
                                         Else
                                             '未払
@@ -559,14 +559,14 @@ Proc_End:
                                             tyBdZeiLine.ZEIRIT = CInt(drs(i)("ZEIRIT"))
                                             tyBdZeiLine.ZEI = CDec(drs(i)("HASU_ZEI_MIHA"))
                                             tyBdZeiLine.IKKATUZEI = CDec(drs(i)("IKKATUZEI_MIHA"))
-                                            tyBdZeiLine.KAIK_IKKATUZEI = gcPub.C_NUM_0
+                                            tyBdZeiLine.KAIK_IKKATUZEI = 0
                                             tyBdZeiLine.MIHA_IKKATUZEI = CDec(drs(i)("IKKATUZEI_MIHA"))
 
                                         End If
 
                                         '明細部
                                         RtnSts = MakeSirStruct_Bd(m_SelLst(intSihLoop), genmGenKakeFl.Kake, strDenKClass, intBdLine, intLastLine, tyBdZeiLine, sirHd, PO_ErrMsg)
-                                        If RtnSts <> gcPub.C_INT_SUCCESS Then GoTo Proc_End
+                                        If RtnSts <> RTN_OK Then GoTo Proc_End
 
                                     Next
                                 End If
@@ -578,7 +578,7 @@ Proc_End:
                         'データ書込
                         If sirHd.Bd.Count > 0 Then
                             RtnSts = m_clsSir.InsertOneDenpyo_IkkatuZei(sirHd, PI_MntYmd, False, PO_ErrMsg, PO_SaiWrnMsg, False)
-                            If RtnSts <> gcPub.C_INT_SUCCESS Then GoTo Proc_End
+                            If RtnSts <> RTN_OK Then GoTo Proc_End
 
                         End If
 
@@ -598,7 +598,7 @@ Proc_End:
 
             End If
 
-            intRtn = gcPub.C_INT_SUCCESS
+            intRtn = RTN_OK
 
         Catch ex As Exception
             Dim objStFrm As StackFrame
@@ -683,7 +683,7 @@ Proc_End:
 
             End Select
 
-            RtnSts = gcPub.C_INT_SUCCESS
+            RtnSts = RTN_OK
 
         Catch ex As Exception
             Dim objStFrm As StackFrame

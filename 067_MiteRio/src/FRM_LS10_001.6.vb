@@ -108,7 +108,7 @@ Partial Public Class FRM_LS10_001
             If txtKariSimeYmd.Value.HasValue Then
                 SQL.AppendLine(" SH.DEN_YMD <= '" & txtKariSimeYmd.Text & "' AND ")
             End If
-            SQL.AppendLine(" SH.GENKAKE_FL = " & FKDef.genmGenKakeFl.Kakeuri & " AND ")
+            SQL.AppendLine(" SH.GENKAKE_FL = " & FKDef.genmGenKakeFl.Kake & " AND ")
             SQL.AppendLine(" SH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
 
             SQL.AppendLine(" WK10_1.DATA_FL = 1 AND ")
@@ -223,7 +223,7 @@ Partial Public Class FRM_LS10_001
                             intRet = m_clsKaisyu.GetOneKaisyu(strCd, CDec(row(0)("GOUKEI_KIN")) _
                                                              , typKaisyu, PO_ErrMsg)
                             Select Case intRet
-                                Case Me.C_ERR_OK
+                                Case RTN_OK
                                     '何もせず処理続行
                                 Case 15
                                     PO_ErrMsg = "回収・支払方法マスタのデータが不足しているため、" & vbCrLf _
@@ -247,7 +247,7 @@ Partial Public Class FRM_LS10_001
                                                                       , typKaisyu, PI_MntYmd, False, PO_ErrMsg, 0)
 
                             Select Case intRet
-                                Case Me.C_ERR_OK
+                                Case RTN_OK
                                     '何もせず処理続行
                                 Case Else
                                     Exit Function
@@ -270,7 +270,7 @@ Partial Public Class FRM_LS10_001
 
             End If
 
-            Insert_R23_KESAI_YOTEI = Me.C_ERR_OK
+            Insert_R23_KESAI_YOTEI = RTN_OK
 
 
         Catch ex As Exception
@@ -301,7 +301,7 @@ Partial Public Class FRM_LS10_001
             SQL.AppendLine("SET ")
 
             SQL.AppendLine(" SHA_SIM_YMD = '" & Com06_DDto99(Me.txtSimeYmd.Text) & "', ")
-            SQL.AppendLine(" SHA_FL = " & FKDef.genmSimeFl.ShoriTyu & ", ")
+            SQL.AppendLine(" SHA_FL = " & FKDef.genmShaFl.Sumi & ", ")
 
             SQL.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
             SQL.AppendLine(" CNTER = CNTER + 1 ")
@@ -327,7 +327,7 @@ Partial Public Class FRM_LS10_001
                     Exit Function
             End Select
 
-            Update_M42_SIRSK_Ikkatu = Me.C_ERR_OK
+            Update_M42_SIRSK_Ikkatu = RTN_OK
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace()
@@ -390,7 +390,7 @@ Partial Public Class FRM_LS10_001
             PO_OneHd.KousinSiji = CLS_D31_Sir.enmKouSiji.Add
 
 
-            MakeSirStruct_Hd = Me.C_ERR_OK
+            MakeSirStruct_Hd = RTN_OK
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace()
@@ -442,7 +442,7 @@ Partial Public Class FRM_LS10_001
 
             PO_OneHd.Bd.Add(typOneBd)
 
-            MakeSirStruct_Bd = Me.C_ERR_OK
+            MakeSirStruct_Bd = RTN_OK
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace()
@@ -486,7 +486,7 @@ Partial Public Class FRM_LS10_001
 
             End Select
 
-            Delete_LS10_SIHA = Me.C_ERR_OK
+            Delete_LS10_SIHA = RTN_OK
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace()
@@ -558,7 +558,7 @@ Partial Public Class FRM_LS10_001
 
             End Select
 
-            Insert_LS10_SIHA = Me.C_ERR_OK
+            Insert_LS10_SIHA = RTN_OK
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace()

@@ -82,12 +82,6 @@ Partial Public Class FRM_LS10_001
 #End Region
 
 #Region "=== 列挙型の宣言 ==="
-    Private Enum MyMode As Integer
-        InitErr
-        Joken
-        Kekka
-    End Enum
-
     ''' <summary>
     ''' The order of the members sets the grid column indexes 0 to 4.
     ''' </summary>

@@ -228,7 +228,7 @@ Public Class FRM_LS10_002
 			' message.
 			If typResult <> Com01Def.Com01Err.Ok Then
 				If typResult = Com01Def.Com01Err.Inv Then
-					iRtn = RTN_NO_DATA
+					iRtn = Com01Def.C_NOTHING
 				Else
 					PO_ErrMsg = "仕入先支払累計の読み込みに失敗しました。"
 				End If

@@ -62,12 +62,12 @@ Partial Public Class FRM_D36_001
             SetNrmCtlProperty()
 
             ' Spread 書式定義情報を設定
-            If SpdMakeNamedStyle(ErrMsg) <> RtnCode.OK Then
+            If SpdMakeNamedStyle(ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
             ' Spread 情報設定
-            If SetSpdInfo(ErrMsg) <> RtnCode.OK Then
+            If SetSpdInfo(ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
@@ -115,12 +115,12 @@ Partial Public Class FRM_D36_001
             End If
 
             ' ショートカットキー一括設定
-            If SetShortcutsAll(ErrMsg) <> RtnCode.OK Then
+            If SetShortcutsAll(ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
             ' Spread 初期化
-            If SpdInitialize(ErrMsg) <> RtnCode.OK Then
+            If SpdInitialize(ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
@@ -204,7 +204,7 @@ Partial Public Class FRM_D36_001
             End If
 
             ' 実行モードを変更する
-            If SubModeJokenInp(CInt(gstrAddParam(3)), ErrMsg) <> RtnCode.OK Then
+            If SubModeJokenInp(CInt(gstrAddParam(3)), ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
@@ -616,7 +616,7 @@ Partial Public Class FRM_D36_001
         Try
 
             '構造体を編集する
-            If CopyHdStruct(m_SirHd(m_curRow + 1), g_SirHd, ErrMsg) <> RtnCode.OK Then
+            If CopyHdStruct(m_SirHd(m_curRow + 1), g_SirHd, ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 
@@ -634,7 +634,7 @@ Partial Public Class FRM_D36_001
             If g_bD36_OkClick = False Then Exit Try
 
             '構造体を書き戻す
-            If CopyHdStruct(g_SirHd, m_SirHd(m_curRow + 1), ErrMsg) <> RtnCode.OK Then
+            If CopyHdStruct(g_SirHd, m_SirHd(m_curRow + 1), ErrMsg) <> RTN_OK Then
                 Exit Try
             End If
 

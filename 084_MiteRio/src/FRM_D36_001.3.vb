@@ -211,9 +211,9 @@ Partial Public Class FRM_D36_001
                 .DanSuu = 1
                 .ColCnt_Dsp = 0     '実質的な表示データの列数（追加行データ用スタイル定義の参照開始位置となる）
                 .ColCnt_All = 0     '全体の列数（項目インデックスではない）
-                .FldCnt_Dsp = fldId.FLD_CNT     '表示データの列数
-                .FldCnt_All = fldId.FLD_CNT + 1 '全体の列数
-                ' The array holds FldCnt_All entries, indices 0 through FLD_CNT. The one slot past
+                .FldCnt_Dsp = fldId.Count_Dsp     '表示データの列数
+                .FldCnt_All = fldId.Count_Dsp + 1 '全体の列数
+                ' The array holds FldCnt_All entries, indices 0 through Count_Dsp. The one slot past
                 ' the visible fields is where the hidden field goes.
                 .Fld = New gtypSpdFldInfo(.FldCnt_All - 1) {}                   '列制御情報テーブル
                 .BlankCellStyleNm = C_STYLENAME_TEXT                            '空のセルの表示に適用するスタイル
@@ -232,64 +232,64 @@ Partial Public Class FRM_D36_001
                     .CanEditAsNewRow = False
 
                     Select Case fldIndex
-                        Case fldId.HeadBtn  '空き行（別ロジック）
+                        Case fldId.KESI_KBN  '消込区分
                             .Retu = 0
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.Item_Click
+                        Case fldId.YOBIDASI_BTN
                             .Retu = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = "明細呼出"
                             .IsSkip = False 'ボタン
                             .CanEditAsNewRow = True
 
-                        Case fldId.Item_ZAN_KIN '残金額
+                        Case fldId.DEN_KIN '伝票金額計
                             .Retu = 2
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = Decimal.Zero
 
-                        Case fldId.Item_SIHARAI_KIN   '消込支払金額
+                        Case fldId.KON_KESI_KIN   '今回消込額
                             .Retu = 3
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = Decimal.Zero
 
-                        Case fldId.Item_KEIYAKU_KINGAKU '契約金額
+                        Case fldId.KESI_RUI '消込累計
                             .Retu = 4
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = Decimal.Zero
 
-                        Case fldId.Item_USIADAS_HIDUKE  '受取年月日
+                        Case fldId.SIME_YMD  '支払締切日
                             .Retu = 5
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
 
-                        Case fldId.Item_SIHARAI_HIDUKE  '支払年月日
+                        Case fldId.DEN_YMD  '仕入日
                             .Retu = 6
                             .CellStyleNm = C_STYLENAME_YMD
                             .ValueAsNewRow = ""
 
-                        Case fldId.Item_MIKESI_DAY  '残日数
+                        Case fldId.DEN_NO  '伝票No
                             .Retu = 7
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.Item_Branch_Num
+                        Case fldId.HTU_NO
                             .Retu = 8
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
 
-                        Case fldId.Item_Kamoku_Name
+                        Case fldId.SIRSK_RM
                             .Retu = 9
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.Item_Tekiyou
+                        Case fldId.TAN_RM
                             .Retu = 10
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        ' Any fldId below FLD_CNT without its own Case ends up here and fails the
+                        ' Any fldId below Count_Dsp without its own Case ends up here and fails the
                         ' whole setup. A new enum member needs a matching Case with its own Retu
                         ' and style.
                         Case Else
@@ -310,14 +310,14 @@ Partial Public Class FRM_D36_001
 
             'Index順ではなく、セルの左上位置順に設定をする
             Dim RetuIndex As Integer = m_SpdInfo.ColCnt_Dsp - 1
-            ' The loop runs through FLD_CNT inclusive and accepts only ROW_ID, while the first
-            ' loop rejects any index below FLD_CNT that has no Case. Both loops can succeed only
-            ' when ROW_ID equals FLD_CNT, which makes ROW_ID the single hidden field, stored in
+            ' The loop runs through Count_Dsp inclusive and accepts only Dummy, while the first
+            ' loop rejects any index below Count_Dsp that has no Case. Both loops can succeed only
+            ' when Dummy equals Count_Dsp, which makes Dummy the single hidden field, stored in
             ' the last slot of Fld.
-            For fldIndex As Integer = fldId.ROW_ID To fldId.FLD_CNT
+            For fldIndex As Integer = fldId.Dummy To fldId.Count_Dsp
                 ' RetuIndex starts one column left of the first hidden column and is incremented
                 ' before use, so hidden fields begin at ColCnt_Dsp. If the visible columns end at
-                ' Retu 10 with ColSpan 1, ColCnt_Dsp is 11 and ROW_ID lands in column 11.
+                ' Retu 10 with ColSpan 1, ColCnt_Dsp is 11 and Dummy lands in column 11.
                 RetuIndex += 1      '例えば、前の項目のColSpateが2ならば、その列はコンバインされ、もう1つ次の列から始まる
                 With m_SpdInfo.Fld(fldIndex)
                     .Initialize()
@@ -330,7 +330,7 @@ Partial Public Class FRM_D36_001
                     .IsSkip = True
                     .CanEditAsNewRow = False
 
-                    If fldIndex = fldId.ROW_ID Then  '隠しID
+                    If fldIndex = fldId.Dummy Then  '隠しID
                         .CellStyleNm = C_STYLENAME_INTEGER
                         .ValueAsNewRow = 0
                     Else
@@ -395,7 +395,7 @@ Partial Public Class FRM_D36_001
     ''' <remarks></remarks>
     Private Function SpdInitialize(ByRef PO_ErrMsg As String) As Integer
         ' Reads m_SpdInfo, so SetSpdInfo must have succeeded first. Columns ColCnt_Dsp through
-        ' ColCnt_All - 1, which hold the ROW_ID column, are created but hidden. Returns 0 on
+        ' ColCnt_All - 1, which hold the Dummy column, are created but hidden. Returns 0 on
         ' success, or -255 with PO_ErrMsg set.
         SpdInitialize = -255
         Try

@@ -32,14 +32,14 @@ Partial Public Class FRM_D36_001
 
                 'エディタ設定
                 If SpdComm.GetCellState_Editable(spd1.ActiveSheet, m_curRow, m_curCol) Then
-                    Call GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, intFld)
+                    Call GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, intFld, 0)
 
                     Select Case intFld
-                        Case E_COL1.sub_kesiKbn
+                        Case fldId.KESI_KBN
                             btnEditor_Kesi.Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                             m_curEditor = btnEditor_Kesi
 
-                        Case E_COL1.sub_MeisaiBtn
+                        Case fldId.YOBIDASI_BTN
                             btnEditor.Text = "明細呼出"
                             m_curEditor = btnEditor
 
@@ -330,29 +330,29 @@ Partial Public Class FRM_D36_001
                 lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します"
 
             Case Else
-                Call GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intFld)
+                Call GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intFld, 0)
                 Select Case intFld
-                    Case E_COL1.sub_kesiKbn
+                    Case fldId.KESI_KBN
                         lblSetumei.Text = "【消込区分】仕入伝票の消込状況が表示されます。全額、なしのみボタンをクリックして変更できます。"
-                    Case E_COL1.sub_MeisaiBtn
+                    Case fldId.YOBIDASI_BTN
                         lblSetumei.Text = "【明細呼出】仕入明細ごとの消込状況を表示するための明細消込画面を表示します"
-                    Case E_COL1.dsp_siireKin
+                    Case fldId.DEN_KIN
                         lblSetumei.Text = "【伝票金額計】仕入伝票の税込合計金額を表示しています"
-                    Case E_COL1.dsp_kesiKonKin
+                    Case fldId.KON_KESI_KIN
                         lblSetumei.Text = "【今回消込額】リレー元支払伝票からの消込額を表示しています。消込額の入力は明細消込画面で行います"
-                    Case E_COL1.dsp_kesiRuikei
+                    Case fldId.KESI_RUI
                         lblSetumei.Text = "【消込累計】仕入伝票への消込額の累計（今回消込額を含む）を表示しています"
-                    Case E_COL1.dsp_shimeYmd
+                    Case fldId.SIME_YMD
                         lblSetumei.Text = "【支払締切日】仕入伝票の支払締切日を表示しています"
-                    Case E_COL1.dsp_sirYmd
+                    Case fldId.DEN_YMD
                         lblSetumei.Text = "【仕入日】仕入伝票の仕入日を表示しています"
-                    Case E_COL1.dsp_denNo
+                    Case fldId.DEN_NO
                         lblSetumei.Text = "【伝票No】仕入伝票の伝票Noを表示しています"
-                    Case E_COL1.dsp_hacNo
+                    Case fldId.HTU_NO
                         lblSetumei.Text = "【発注No】仕入伝票の発注Noを表示しています"
-                    Case E_COL1.dsp_sirSkMei
+                    Case fldId.SIRSK_RM
                         lblSetumei.Text = "【仕入先略名】仕入伝票の仕入先略名を表示しています"
-                    Case E_COL1.dsp_tantoMei
+                    Case fldId.TAN_RM
                         lblSetumei.Text = "【担当略名】仕入伝票の担当略名を表示しています"
                 End Select
 

@@ -14,7 +14,7 @@ Partial Class FRM_D36_001
         Dim DateTimeCellType2 As FarPoint.Win.Spread.CellType.DateTimeCellType = New FarPoint.Win.Spread.CellType.DateTimeCellType()
         Dim NumberCellType1 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
         Dim NumberCellType2 As FarPoint.Win.Spread.CellType.NumberCellType = New FarPoint.Win.Spread.CellType.NumberCellType()
-        Me.Ani_ProgressRev1 = New FKClasses.Ani_ProgressRev()
+        Me.Ani_ProgressRev1 = New Ani_ProgressRev()
         Me.grpJoken = New System.Windows.Forms.GroupBox()
         Me.pnlJoken = New System.Windows.Forms.Panel()
         Me.Label2 = New System.Windows.Forms.Label()

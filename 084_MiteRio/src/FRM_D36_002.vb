@@ -68,10 +68,10 @@ Public Class FRM_D36_002
             lblSetumei.Text = ""
 
             '黄色スタイルの追加（既存のFmt_spd_styのままだと入力文字列全体が反転してしまう）
-            If SpdMakeNamedStyle(D_ErrMsg) <> FOK Then Exit Try
+            If SpdMakeNamedStyle(D_ErrMsg) <> RTN_OK Then Exit Try
 
             'スプレッドのユーザー定義属性情報の初期点セット
-            If SetSpdInfo(D_ErrMsg) <> FOK Then Exit Try
+            If SetSpdInfo(D_ErrMsg) <> RTN_OK Then Exit Try
 
             '-----
             '初期処理完了
@@ -104,14 +104,14 @@ Public Class FRM_D36_002
             '初期処理
             '-----
             'ショートカットキーの設定
-            If SetShortcutsAll(D_ErrMsg) <> FOK Then Exit Try
+            If SetShortcutsAll(D_ErrMsg) <> RTN_OK Then Exit Try
 
             'スプレッドの初期設定
-            If SpdInitialize(D_ErrMsg) <> FOK Then Exit Try
+            If SpdInitialize(D_ErrMsg) <> RTN_OK Then Exit Try
 
             'コントロールの初期設定
             '(レジストリに前回の位置情報がある場合は、復元する)
-            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", S_LoadingTitleRetu) = FOK AndAlso IsNumeric(S_LoadingTitleRetu) Then
+            If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "WindowState", S_LoadingTitleRetu) = RTN_OK AndAlso IsNumeric(S_LoadingTitleRetu) Then
                 ' FormClosing stores WindowState as its number, which is why it is read back with
                 ' IsNumeric and CInt.
                 Select Case CInt(S_LoadingTitleRetu)
@@ -121,10 +121,10 @@ Public Class FRM_D36_002
                         ' When maximized, the stored position and size are not applied.
                         Me.WindowState = FormWindowState.Maximized
                     Case Else
-                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", S_LoadingTitleRetu) = FOK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Left = CInt(S_LoadingTitleRetu)
-                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", S_LoadingTitleRetu) = FOK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Top = CInt(S_LoadingTitleRetu)
-                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", S_LoadingTitleRetu) = FOK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Width = CInt(S_LoadingTitleRetu)
-                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", S_LoadingTitleRetu) = FOK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Height = CInt(S_LoadingTitleRetu)
+                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", S_LoadingTitleRetu) = RTN_OK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Left = CInt(S_LoadingTitleRetu)
+                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenTop", S_LoadingTitleRetu) = RTN_OK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Top = CInt(S_LoadingTitleRetu)
+                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", S_LoadingTitleRetu) = RTN_OK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Width = CInt(S_LoadingTitleRetu)
+                        If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", S_LoadingTitleRetu) = RTN_OK Then If IsNumeric(S_LoadingTitleRetu) Then Me.Height = CInt(S_LoadingTitleRetu)
                 End Select
             Else
                 ' With no readable stored state, COM09_LocateForm places the form.
@@ -141,7 +141,7 @@ Public Class FRM_D36_002
             End With
 
             'グリッドに明細表示
-            If SetSpdFromArray(D_ErrMsg) <> FOK Then Exit Try
+            If SetSpdFromArray(D_ErrMsg) <> RTN_OK Then Exit Try
             Call RefreshTotal()
 
             '-----
@@ -330,7 +330,7 @@ Public Class FRM_D36_002
         Try
             ' The current line is copied into g_SirBd before the history form opens. If the copy
             ' fails, nothing opens and the returned message is shown.
-            If CopyBdStruct(g_SirHd.SirBd(m_curRow + 1), g_SirBd, W_ErrMsg) <> FOK Then Exit Try
+            If CopyBdStruct(g_SirHd.SirBd(m_curRow + 1), g_SirBd, W_ErrMsg) <> RTN_OK Then Exit Try
             wfrm = New FRM_D36_003
             wfrm.ShowDialog(Me)
             wfrm.Dispose()
@@ -470,31 +470,31 @@ Public Class FRM_D36_002
         Try
             PO_ErrMsg = ""
 
-            If SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg) <> RTN_OK Then Exit Try
             '左詰黄
-            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg) <> RTN_OK Then Exit Try
 
             If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_MID, PO_ErrMsg, 255, True,
-                                          FarPoint.Win.Spread.CellHorizontalAlignment.Center) <> FOK Then Exit Try
+                                          FarPoint.Win.Spread.CellHorizontalAlignment.Center) <> RTN_OK Then Exit Try
             If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_RIGHT, PO_ErrMsg, 255, True,
-                                          FarPoint.Win.Spread.CellHorizontalAlignment.Right) <> FOK Then Exit Try
+                                          FarPoint.Win.Spread.CellHorizontalAlignment.Right) <> RTN_OK Then Exit Try
             '日付用スタイル
-            If SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg) <> RTN_OK Then Exit Try
             '金額スタイル(桁数11)
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_KIN, 0, -0.99999999999E+11, 0.99999999999E+11, True, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_KIN, 0, -0.99999999999E+11, 0.99999999999E+11, True, PO_ErrMsg) <> RTN_OK Then Exit Try
             '整数スタイル(桁数9)
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -0.999999999E+09, 0.999999999E+09, False, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -0.999999999E+09, 0.999999999E+09, False, PO_ErrMsg) <> RTN_OK Then Exit Try
             '数量スタイル(桁数7)
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -0.9999999E+07, 0.9999999E+07, True, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, gKetaSUR_SYOSU_DISP, -0.9999999E+07, 0.9999999E+07, True, PO_ErrMsg) <> RTN_OK Then Exit Try
             '数量スタイル(桁数7)
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, gKetaJUR_SYOSU_DISP, -0.9999999E+07, 0.9999999E+07, True, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, gKetaJUR_SYOSU_DISP, -0.9999999E+07, 0.9999999E+07, True, PO_ErrMsg) <> RTN_OK Then Exit Try
             '単価スタイル(桁数9)
-            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, gKetaTANKA_SYOSU_DISP, -0.999999999E+09, 0.999999999E+09, True, PO_ErrMsg) <> FOK Then Exit Try
+            If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, gKetaTANKA_SYOSU_DISP, -0.999999999E+09, 0.999999999E+09, True, PO_ErrMsg) <> RTN_OK Then Exit Try
 
             '-----
             '処理完了
             '-----
-            SpdMakeNamedStyle = FOK
+            SpdMakeNamedStyle = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -506,11 +506,11 @@ Public Class FRM_D36_002
     ' 【スプレッド】項目情報の初期配置
     '------------------------------------------------------------------------------------
     '   【引数】PO_ErrMsg   :エラー時返却メッセージ
-    '   【戻り値】FOK       :正常
+    '   【戻り値】RTN_OK       :正常
     '           ERR_NO1     :論理エラー
-    '           ERR_NO255   :例外エラー
+    '           RTN_ERR   :例外エラー
     Private Function SetSpdInfo(ByRef PO_ErrMsg As String) As Integer
-        SetSpdInfo = ERR_NO255
+        SetSpdInfo = RTN_ERR
         Dim i As Integer
         Dim wRetu As Integer = 0
 
@@ -680,7 +680,7 @@ Public Class FRM_D36_002
             '-----
             '処理完了
             '-----
-            SetSpdInfo = FOK
+            SetSpdInfo = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -692,13 +692,13 @@ Public Class FRM_D36_002
     '　Enter代替のファンクションキー設定（画面全体）
     '------------------------------------------------------------------------------------
     '   【引数】PO_ErrMsg   :エラー時返却メッセージ
-    '   【戻り値】FOK       :正常
+    '   【戻り値】RTN_OK       :正常
     '           ERR_NO1     :論理エラー
-    '           ERR_NO255   :例外エラー
+    '           RTN_ERR   :例外エラー
     Private Function SetShortcutsAll(ByRef PO_ErrMsg As String) As Integer
         Dim D_ShortcutLists As New List(Of String)
 
-        SetShortcutsAll = ERR_NO255
+        SetShortcutsAll = RTN_ERR
         Try
             PO_ErrMsg = ""
 
@@ -709,7 +709,7 @@ Public Class FRM_D36_002
 
             SetShortcuts(Me, Me.GcShortcut1, D_ShortcutLists.ToArray, False)
 
-            SetShortcutsAll = FOK
+            SetShortcutsAll = RTN_OK
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
@@ -720,13 +720,13 @@ Public Class FRM_D36_002
     '　【スプレッド】項目情報を基に、スプレッド列数、列スタイル、列ロックを設定
     '------------------------------------------------------------------------------------
     '   【引数】PO_ErrMsg   :エラー時返却メッセージ
-    '   【戻り値】FOK       :正常
+    '   【戻り値】RTN_OK       :正常
     '           ERR_NO1     :論理エラー
-    '           ERR_NO255   :例外エラー
+    '           RTN_ERR   :例外エラー
     Private Function SpdInitialize(ByRef PO_ErrMsg As String) As Integer
         Dim i As Integer
 
-        SpdInitialize = ERR_NO255
+        SpdInitialize = RTN_ERR
         Try
             PO_ErrMsg = ""
 
@@ -773,7 +773,7 @@ Public Class FRM_D36_002
                 End With
             End With
 
-            SpdInitialize = FOK
+            SpdInitialize = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -948,7 +948,7 @@ Public Class FRM_D36_002
                m_curCol >= 0 AndAlso
                SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol) Then
                 'カレントセルから対応する項目名＆列Idxを取得する
-                Call GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, curSpdFld)
+                Call GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, curSpdFld, 0)
 
                 Select Case curSpdFld
                     Case fldId.YOBIDASI_BTN
@@ -1024,7 +1024,7 @@ Public Class FRM_D36_002
             If m_curEditor Is Nothing Then Exit Try
 
             'カレントセルから対応する項目名＆列Idxを取得する
-            Call GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, curSpdFld)
+            Call GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, curSpdFld, 0)
             '-----
             '初期処理完了
 
@@ -1580,7 +1580,7 @@ Public Class FRM_D36_002
             Case Else
                 ' An empty control name falls through to here, and the text is chosen by the field
                 ' at PI_Row, PI_Col.
-                Call GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, W_fldId)
+                Call GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, W_fldId, 0)
 
                 Select Case W_fldId
                     Case fldId.KESI_KBN
@@ -1643,23 +1643,23 @@ Public Class FRM_D36_002
     ' 【スプレッド】支払伝票明細リストよりスプレッドの各セルをセット
     '------------------------------------------------------------------------------------
     '   【引数】PO_ErrMsg       :エラー時返却メッセージ
-    '   【戻り値】FOK           :正常
+    '   【戻り値】RTN_OK           :正常
     '           ERR_NO1         :入力チェックエラー
-    '           ERR_NO255       :例外エラー
+    '           RTN_ERR       :例外エラー
 
     Private Function SetSpdFromArray(ByRef PO_ErrMsg As String) As Integer
         Dim W_KESI_KBN As String
         Dim i As Integer, r As Integer
 
-        SetSpdFromArray = ERR_NO255
+        SetSpdFromArray = RTN_ERR
         Try
             PO_ErrMsg = ""
 
             spd1_Main.RowCount = 0
             ' SirBd holds lines from index 1, so a Length of 1 or less means there are no lines.
-            ' The grid is left with no rows, and this still returns FOK.
+            ' The grid is left with no rows, and this still returns RTN_OK.
             If g_SirHd.SirBd.Length < 2 Then
-                SetSpdFromArray = FOK
+                SetSpdFromArray = RTN_OK
                 Exit Try
             End If
 
@@ -1769,7 +1769,7 @@ Public Class FRM_D36_002
             '-----
             '処理完了
             '-----
-            SetSpdFromArray = FOK
+            SetSpdFromArray = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -1856,7 +1856,7 @@ Public Class FRM_D36_002
     '　今回消込額、消込累計の合計再計算
     '------------------------------------------------------------------------------------
     Private Function RefreshTotal() As Integer
-        RefreshTotal = ERR_NO255
+        RefreshTotal = RTN_ERR
         Dim W_ErrMsg As String = ""           'エラーメッセージ
         Dim W_KesiKindSum As Integer = 0
 
@@ -1900,7 +1900,7 @@ Public Class FRM_D36_002
 
             End With
 
-            RefreshTotal = FOK
+            RefreshTotal = RTN_OK
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
             W_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
@@ -1916,7 +1916,7 @@ Public Class FRM_D36_002
     '　明細毎　消込方法=全額消込　にセット（未消込の場合）
     '------------------------------------------------------------------------------------
     Private Function ChangeKesiKbnToZengaku_All() As Integer
-        ChangeKesiKbnToZengaku_All = ERR_NO255
+        ChangeKesiKbnToZengaku_All = RTN_ERR
         Dim W_ErrMsg As String = ""           'エラーメッセージ
 
         Try
@@ -1952,7 +1952,7 @@ Public Class FRM_D36_002
 
             ' Only the three columns that RefreshSpdFromArray writes are refreshed. The other
             ' columns keep what SetSpdFromArray loaded.
-            If RefreshSpdFromArray(W_ErrMsg) <> FOK Then Exit Try
+            If RefreshSpdFromArray(W_ErrMsg) <> RTN_OK Then Exit Try
 
             'セルの値をエディタに反映
             Call EditorUpdateFromCell()
@@ -1960,7 +1960,7 @@ Public Class FRM_D36_002
 
             Call RefreshTotal()
 
-            ChangeKesiKbnToZengaku_All = FOK
+            ChangeKesiKbnToZengaku_All = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -1977,7 +1977,7 @@ Public Class FRM_D36_002
     '　明細毎　今回の消込額をクリア
     '------------------------------------------------------------------------------------
     Private Function ClearKonKesiKin_All() As Integer
-        ClearKonKesiKin_All = ERR_NO255
+        ClearKonKesiKin_All = RTN_ERR
         Dim W_KESI_KIN_TOT As Integer
         Dim W_ErrMsg As String = ""           'エラーメッセージ
 
@@ -2026,7 +2026,7 @@ Public Class FRM_D36_002
 
             End With
 
-            If RefreshSpdFromArray(W_ErrMsg) <> FOK Then Exit Try
+            If RefreshSpdFromArray(W_ErrMsg) <> RTN_OK Then Exit Try
 
             'セルの値をエディタに反映
             Call EditorUpdateFromCell()
@@ -2034,7 +2034,7 @@ Public Class FRM_D36_002
 
             Call RefreshTotal()
 
-            ClearKonKesiKin_All = FOK
+            ClearKonKesiKin_All = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -2054,7 +2054,7 @@ Public Class FRM_D36_002
     Private Function RefreshSpdFromArray(ByRef PO_ErrMsg As String) As Integer
         Dim w_KesiKbn As String
 
-        RefreshSpdFromArray = ERR_NO255
+        RefreshSpdFromArray = RTN_ERR
         Try
             PO_ErrMsg = ""
 
@@ -2092,7 +2092,7 @@ Public Class FRM_D36_002
             '-----
             '処理完了
             '-----
-            RefreshSpdFromArray = FOK
+            RefreshSpdFromArray = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -2118,7 +2118,7 @@ Public Class FRM_D36_002
             '処理開始
             '------
             Me.Enabled = False
-            If ErrCheck(FirstFocusCtl, ErrRow, ErrCol, W_ErrMsg) <> FOK Then Exit Try
+            If ErrCheck(FirstFocusCtl, ErrRow, ErrCol, W_ErrMsg) <> RTN_OK Then Exit Try
 
             '-----
             '処理完了
@@ -2170,7 +2170,7 @@ Public Class FRM_D36_002
         Dim W_ErrMsg As String = ""           'エラーメッセージ
         Dim W_ErrFlg As Boolean = False
 
-        ErrCheck = ERR_NO255
+        ErrCheck = RTN_ERR
         Try
             PO_FocusCtl = Nothing
             PO_ErrRow = -1
@@ -2245,7 +2245,7 @@ Public Class FRM_D36_002
             '-----
             '処理完了
             '-----
-            ErrCheck = FOK
+            ErrCheck = RTN_OK
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

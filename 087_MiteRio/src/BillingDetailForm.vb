@@ -39,6 +39,7 @@ Public Class BillingDetailForm
     ''' Billing customer row. ShowData reads its amount, flag and name columns directly.
     ''' </summary>
     Private m_seqskDr As DataRow            ' 請求先マスタデータ行
+    Private m_frmSyori As FRM_COM09_001 = Nothing    ' 進行状況画面
 
     '=====================================================================================
     '   画面制御
@@ -195,7 +196,7 @@ Public Class BillingDetailForm
 
         Try
 
-            lblSimeYmd.Text = Com06.Com06_DayFmt(m_Joken.SimeYmd)
+            lblSimeYmd.Text = Com06.Com06_DayFmt(FK26.gusrFK26_Joken.SimeYmd)
             lblSeqskCd.Text = CType(m_seqskDr("SEQSK_CD"), String)
             lblSeqskNm1.Text = CType(m_seqskDr("SEQSK_NM1"), String)
             lblSeqskNm2.Text = CType(m_seqskDr("SEQSK_NM2"), String)

@@ -315,8 +315,8 @@ PROC_EXIT:
             buf.Append(" M32.SEQSK_CD = M32.TOKSK_CD AND ").AppendLine()
             ' An enum joined with & is written as its numeric value, so the SQL compares against
             ' plain numbers.
-            buf.Append(" M32.SIYO_KBN = " & genmSiyoKbn.Siyou & " AND ").AppendLine()
-            buf.Append(" M32.GENKAKE_FL IN (" & genmGnkkFl.Genkin & ", " & genmGnkkFl.Furikomi & ") AND ").AppendLine()             '2006.05.12
+            buf.Append(" M32.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND ").AppendLine()
+            buf.Append(" M32.GENKAKE_FL IN (" & genmGenKakeFl.Kake & ", " & genmGenKakeFl.Mae & ") AND ").AppendLine()             '2006.05.12
             buf.Append(" M32.SIME_TYPE = " & m_nSimeType & " AND ").AppendLine()
 
             Select Case m_nSimeType
@@ -456,10 +456,10 @@ PROC_EXIT:
             buf.Append("  (D11.KAISYA_CD = M32.KAISYA_CD AND ").AppendLine()
             buf.Append("   D11.SEQSK_CD = M32.TOKSK_CD) ").AppendLine()
             buf.Append("WHERE ").AppendLine()
-            buf.Append(" D11.GENKAKE_FL IN (" & genmGnkkFl.Genkin & ", " & genmGnkkFl.Furikomi & ") AND ").AppendLine()            '2006.05.12
-            buf.Append(" D11.KEIJO_FL = " & genmKeijoFl.Keijyou & " AND ").AppendLine()
+            buf.Append(" D11.GENKAKE_FL IN (" & genmGenKakeFl.Kake & ", " & genmGenKakeFl.Mae & ") AND ").AppendLine()            '2006.05.12
+            buf.Append(" D11.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ").AppendLine()
             buf.Append(" D11.SIME_YMD = '" & Com06_DDto99(txtSimeYmd.Text) & "' AND ").AppendLine()
-            buf.Append(" M32.SIYO_KBN = " & genmSiyoKbn.Siyou & " AND ").AppendLine()
+            buf.Append(" M32.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND ").AppendLine()
             buf.Append(" M32.SIME_TYPE = " & m_nSimeType & " AND ").AppendLine()
             If Trim(txtSeqskCd_Fr.Text) <> "" Then
                 buf.Append(" D11.SEQSK_CD >= '" & txtSeqskCd_Fr.Text.Replace("'", "''") & "' AND ").AppendLine()

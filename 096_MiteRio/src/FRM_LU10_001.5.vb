@@ -617,8 +617,8 @@ Partial Public Class FRM_LU10_001
             strSQL.AppendLine(" WK.TANID = '" & Replace(gstrTanmatu, "'", "''") & "' AND ")
             strSQL.AppendLine(" UH.SIME_YMD = '" & Replace(Com06_DDto99(txtSimeYmd.Text), "'", "''") & "' AND ")
             strSQL.AppendLine(" UH.TAX_PROC_FL = " & 0 & " AND ")
-            strSQL.AppendLine(" UH.GENKAKE_FL IN (" & FKDef.genmGenKakeFl.Kake & "," & FKDef.genmGenKakeFl.Tenpo & ") AND ")
-            strSQL.AppendLine(" UH.KEIJO_FL = " & SIME_M_DATA_KEIJO_FL.KAKE_URI & " AND ")
+            strSQL.AppendLine(" UH.GENKAKE_FL IN (" & FKDef.genmGenKakeFl.Kake & "," & FKDef.genmGenKakeFl.Mae & ") AND ")
+            strSQL.AppendLine(" UH.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND ")
             ' Detail lines numbered gunyTAX_LAST_LINE_NO and above are left out of the sums.
             strSQL.AppendLine(" UB.LINE_NO < " & gunyTAX_LAST_LINE_NO & " AND ")
             strSQL.AppendLine(" WK.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
@@ -655,14 +655,14 @@ Partial Public Class FRM_LU10_001
             strSQL.Length = 0
             strSQL.AppendLine("UPDATE WLU10_SEIQ_SIME_2 SET ")
             strSQL.AppendLine(" IKKATUZEI = (CASE TAX_HSU_FL")
-            ' Rounding is chosen per row by TAX_HSU_FL. For ARI, adding 0.99 away from zero and
+            ' Rounding is chosen per row by TAX_HSU_FL. For Up, adding 0.99 away from zero and
             ' then truncating rounds any fraction of 0.005 or more away from zero. Example: ZEIOFF
             ' 1234 at ZEIRIT 10 gives 123.40, then 124.39, then 124; -123.40 gives -124. An exact
             ' 123.00 stays 123.
-            strSQL.AppendLine(" WHEN " & SIME_TAX_HSU_FL.ARI & " THEN ( ROUND(ROUND( (ZEIOFF*ZEIRIT / 100.0000) + (0.99) * SIGN(ZEIOFF*ZEIRIT / 100.0000), 2),0,1))  ")
-            ' For NASHI, the third ROUND argument 1 truncates toward zero. Example: 123.9 becomes
+            strSQL.AppendLine(" WHEN " & FKDef.genmTaxHsuFl.Up & " THEN ( ROUND(ROUND( (ZEIOFF*ZEIRIT / 100.0000) + (0.99) * SIGN(ZEIOFF*ZEIRIT / 100.0000), 2),0,1))  ")
+            ' For Down, the third ROUND argument 1 truncates toward zero. Example: 123.9 becomes
             ' 123 and -123.9 becomes -123.
-            strSQL.AppendLine(" WHEN " & SIME_TAX_HSU_FL.NASHI & " THEN ( ROUND( (ZEIOFF*ZEIRIT / 100.0000) , 0, 1) )  ")
+            strSQL.AppendLine(" WHEN " & FKDef.genmTaxHsuFl.Down & " THEN ( ROUND( (ZEIOFF*ZEIRIT / 100.0000) , 0, 1) )  ")
             ' Any other flag value rounds half away from zero. Example: 123.5 becomes 124 and
             ' 123.4 becomes 123.
             strSQL.AppendLine(" ELSE ( ROUND( (ZEIOFF*ZEIRIT / 100.0000) , 0) ) END) ")

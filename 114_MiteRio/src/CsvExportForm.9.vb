@@ -330,7 +330,7 @@ Partial Public Class CsvExportForm
 
             Dim dt As DataTable = PO_ds.Tables("seiqUriMei")
             ' The bar's maximum is the row count; CountUp(1) advances it once per written row.
-            MDL_DL11_Main.m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
+            m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
 
 
             ' False overwrites any existing file rather than appending.
@@ -473,13 +473,13 @@ Partial Public Class CsvExportForm
                     Next
                     fs.WriteLine(wkStr)
 
-                    MDL_DL11_Main.m_frmSyori.CountUp(1)
+                    m_frmSyori.CountUp(1)
 
                     ' Lets the progress window handle a pending Cancel click before CancelClicked
                     ' is read below; without it the flag would not change during the loop.
                     System.Windows.Forms.Application.DoEvents()
 
-                    If MDL_DL11_Main.m_frmSyori.CancelClicked Then
+                    If m_frmSyori.CancelClicked Then
                         PO_ErrMsg = "処理を中止しました。"
                         ' Exit Try skips setting intRtn to 0, so a cancel returns -255 with this
                         ' message. The Using block still closes the writer, leaving the rows

@@ -60,6 +60,7 @@ Partial Public Class CsvExportForm
 
     '保存時用パラメータ
     Private m_targetData As genmFK31_target          '現在の選択先情報　料金請求or納品書
+    Private m_frmSyori As FRM_COM09_001 = Nothing    '進行状況画面
 
     Public SourceTable As DataTable
     Public m_FK31_SimeYmd As String

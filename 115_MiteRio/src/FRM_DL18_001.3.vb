@@ -175,9 +175,9 @@ Partial Public Class FRM_DL18_001
 
                 ' Copy before Clear, because the table is refilled from the copy with only the
                 ' rows whose report user exists.
-                Dim dt As DataTable = gdtFK26_Seqsk.Copy()
+                Dim dt As DataTable = FK26.SummaryTable.Copy()
 
-                gdtFK26_Seqsk.Clear()
+                FK26.SummaryTable.Clear()
 
                 ' On failure the message in strMsg is shown by Finally.
                 rtn = ConnectToWebReportDB(strMsg)
@@ -190,11 +190,11 @@ Partial Public Class FRM_DL18_001
                     rtn = GetWRUser(dt.Rows(cnt)("WR_USER_NAME"), strMsg)
                     ' A customer with no report user is dropped silently; any other negative code
                     ' stops the search and leaves the table only partly refilled.
-                    If rtn <> WRErrCode.ERR_NO_USER Then
+                    If rtn <> 15 Then
                         If rtn < 0 Then
                             Exit Sub
                         End If
-                        gdtFK26_Seqsk.ImportRow(dt.Rows(cnt))
+                        FK26.SummaryTable.ImportRow(dt.Rows(cnt))
                     End If
 
                 Next 'cnt
@@ -203,7 +203,7 @@ Partial Public Class FRM_DL18_001
 
             ' Zero rows: the message is shown by Finally, and focus returns to the selected issue
             ' status option.
-            If gdtFK26_Seqsk.Rows.Count < 1 Then
+            If FK26.SummaryTable.Rows.Count < 1 Then
                 strMsg = "集計結果は０件でした。"
 
                 Select Case True
@@ -214,10 +214,10 @@ Partial Public Class FRM_DL18_001
                 Exit Sub
             End If
 
-            If gdtFK26_Seqsk.Rows.Count <> 0 Then
+            If FK26.SummaryTable.Rows.Count <> 0 Then
 
                 If m_frmSyori IsNot Nothing Then
-                    m_frmSyori.SetBarValue(gdtFK26_Seqsk.Rows.Count, 0, 0)
+                    m_frmSyori.SetBarValue(FK26.SummaryTable.Rows.Count, 0, 0)
                 End If
 
                 'データ表示
@@ -354,9 +354,9 @@ Partial Public Class FRM_DL18_001
 
             '発行区分
             Select Case True
-                Case rdoHakkoAll.Checked : m_Joken.HakkoKbn = enmFk26HakkoKbn.All
-                Case rdoHakkoYet.Checked : m_Joken.HakkoKbn = enmFk26HakkoKbn.Unissued
-                Case rdoHakkoAlready.Checked : m_Joken.HakkoKbn = enmFk26HakkoKbn.Already
+                Case rdoHakkoAll.Checked : m_Joken.HakkoKbn = FK26.enmFk26HakkoKbn.All
+                Case rdoHakkoYet.Checked : m_Joken.HakkoKbn = FK26.enmFk26HakkoKbn.Unissued
+                Case rdoHakkoAlready.Checked : m_Joken.HakkoKbn = FK26.enmFk26HakkoKbn.Already
             End Select
 
             m_Joken.HakkoYmd = txtHakkoYmd.Text.Replace("/", "")
@@ -377,25 +377,25 @@ Partial Public Class FRM_DL18_001
             End If
 
             ' Fields not set below keep the values Initialize gives them.
-            gusrFK26_Joken.Initialize()
+            FK26.gusrFK26_Joken.Initialize()
 
-            gusrFK26_Joken.PgId = "DL18"
-            gusrFK26_Joken.SimeYmd = m_Joken.SimeYmd
-            gusrFK26_Joken.onlyPreSime = m_Joken.onlyPreSime
-            gusrFK26_Joken.WRRenkeiOnly = m_Joken.WRRenkeiOnly
-            gusrFK26_Joken.HakkoKbn = m_Joken.HakkoKbn
-            gusrFK26_Joken.gokeiUriOnly = m_Joken.gokeiUriOnly
-            gusrFK26_Joken.FuyoFukumu = m_Joken.FuyoFukumu
-            gusrFK26_Joken.Jogai = m_Joken.Jogai
-            gusrFK26_Joken.NyukinGrpKbn = m_Joken.NyukinGrpKbn
+            FK26.gusrFK26_Joken.PgId = "DL18"
+            FK26.gusrFK26_Joken.SimeYmd = m_Joken.SimeYmd
+            FK26.gusrFK26_Joken.onlyPreSime = m_Joken.onlyPreSime
+            FK26.gusrFK26_Joken.WRRenkeiOnly = m_Joken.WRRenkeiOnly
+            FK26.gusrFK26_Joken.HakkoKbn = m_Joken.HakkoKbn
+            FK26.gusrFK26_Joken.gokeiUriOnly = m_Joken.gokeiUriOnly
+            FK26.gusrFK26_Joken.FuyoFukumu = m_Joken.FuyoFukumu
+            FK26.gusrFK26_Joken.Jogai = m_Joken.Jogai
+            FK26.gusrFK26_Joken.NyukinGrpKbn = m_Joken.NyukinGrpKbn
 
             ' From and To are the same code, so at most one customer code is searched.
-            gusrFK26_Joken.SeqskCdFr = m_Joken.SeqskCd
-            gusrFK26_Joken.SeqskCdTo = m_Joken.SeqskCd
+            FK26.gusrFK26_Joken.SeqskCdFr = m_Joken.SeqskCd
+            FK26.gusrFK26_Joken.SeqskCdTo = m_Joken.SeqskCd
 
-            gusrFK26_Joken.TokskBnrCd1 = m_Joken.TokskBnrCd1
-            gusrFK26_Joken.TanCd = m_Joken.TanCd
-            gusrFK26_Joken.JigyouCd = m_Joken.JigyouCd
+            FK26.gusrFK26_Joken.TokskBnrCd1 = m_Joken.TokskBnrCd1
+            FK26.gusrFK26_Joken.TanCd = m_Joken.TanCd
+            FK26.gusrFK26_Joken.JigyouCd = m_Joken.JigyouCd
 
             If FK26_GetData_Seqsk(strMsg) < 0 Then
                 Exit Try
@@ -440,14 +440,14 @@ Partial Public Class FRM_DL18_001
             With spdBody_Sheet1
 
                 'スプレッドの行数設定
-                .RowCount = gdtFK26_Seqsk.Rows.Count
+                .RowCount = FK26.SummaryTable.Rows.Count
 
                 '各行にデータテーブルの値を表示する
-                For idx As Integer = 0 To gdtFK26_Seqsk.Rows.Count - 1
+                For idx As Integer = 0 To FK26.SummaryTable.Rows.Count - 1
 
                     ' Spread row idx always matches table row idx; SubF6Syori relies on this to
                     ' find the selected customer.
-                    Dim drw As DataRow = gdtFK26_Seqsk.Rows(idx)
+                    Dim drw As DataRow = FK26.SummaryTable.Rows(idx)
 
                     ' スプレッド
                     .Cells(idx, 0).Text = drw("SEQSK_CD").ToString()      ' 請求先コード
@@ -619,9 +619,9 @@ Partial Public Class FRM_DL18_001
                 Exit Try
             End If
 
-            Dim drwHdr As DataRow = gdtFK26_Seqsk.Rows.Item(selectCnt(0).Row)
+            Dim drwHdr As DataRow = FK26.SummaryTable.Rows.Item(selectCnt(0).Row)
             ' The invoice form is opened modeless, so the list stays usable while it is open.
-            Dim objForm As New FRM_FK26_SEIQ(drwHdr)
+            Dim objForm As New BillingDetailForm(drwHdr)
             objForm.Show()
 
         Catch ex As Exception

@@ -51,14 +51,14 @@ Partial Public Class FRM_DL18_001
             End If
 
             '印刷ワークデーブル⇒mFK26_SEIQを全コピー
-            m_dtPrintOn = gdtFK26_Seqsk.Clone()
+            m_dtPrintOn = FK26.SummaryTable.Clone()
             For inti As Integer = 0 To wSelections.Length - 1
                 For intj As Integer = 0 To wSelections(inti).RowCount - 1
-                    ' Selection row numbers index gdtFK26_Seqsk directly, so grid rows must stay
+                    ' Selection row numbers index FK26.SummaryTable directly, so grid rows must stay
                     ' in the same order as the table rows. A range at Row 3 with RowCount 2
                     ' imports rows 3 and 4. Overlapping ranges import the same row twice.
                     Dim wrowno As Integer = wSelections(inti).Row + intj
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(wrowno))
+                    m_dtPrintOn.ImportRow(FK26.SummaryTable.Rows(wrowno))
                 Next
             Next
             ' The work table is cloned fresh on every run, so adding the processed-flag column
@@ -172,19 +172,19 @@ Partial Public Class FRM_DL18_001
             End If
 
             '印刷ワークデーブル⇒mFK26_SEIQを全コピー
-            m_dtPrintOn = gdtFK26_Seqsk.Clone()
+            m_dtPrintOn = FK26.SummaryTable.Clone()
             For inti As Integer = 0 To wSelections.Length - 1
                 For intj As Integer = 0 To wSelections(inti).RowCount - 1
                     Dim wrowno As Integer = wSelections(inti).Row + intj
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(wrowno))
+                    m_dtPrintOn.ImportRow(FK26.SummaryTable.Rows(wrowno))
                 Next
             Next
 
             '2021/07/28 GridEXエクセル出力対応 -----------------------START
-            Dim dlg As New FRM_FK31_001(FRM_FK31_001.genmFK31_target.Seiqsyo)
+            Dim dlg As New CsvExportForm(CsvExportForm.genmFK31_target.Seiqsyo)
             ' The dialog gets the same DataTable instance as the work table. The export does not
             ' need the "Sumi" column, so it is not added here.
-            dlg.m_FK31_dt = m_dtPrintOn
+            dlg.SourceTable = m_dtPrintOn
             dlg.m_FK31_SimeYmd = m_Joken.SimeYmd
             dlg.ShowDialog(Me)
             '2021/07/28 GridEXエクセル出力対応 -----------------------E N D
@@ -255,11 +255,11 @@ Partial Public Class FRM_DL18_001
             End If
 
             '印刷ワークデーブル⇒mFK26_SEIQを全コピー
-            m_dtPrintOn = gdtFK26_Seqsk.Clone()
+            m_dtPrintOn = FK26.SummaryTable.Clone()
             For inti As Integer = 0 To wSelections.Length - 1
                 For intj As Integer = 0 To wSelections(inti).RowCount - 1
                     Dim wrowno As Integer = wSelections(inti).Row + intj
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(wrowno))
+                    m_dtPrintOn.ImportRow(FK26.SummaryTable.Rows(wrowno))
                 Next
             Next
             m_dtPrintOn.Columns.Add("Sumi", System.Type.GetType("System.Int32"))
@@ -425,11 +425,11 @@ Partial Public Class FRM_DL18_001
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "PDFPath", fbd.SelectedPath)
 
             '印刷ワークデーブル⇒mFK26_SEIQを全コピー
-            m_dtPrintOn = gdtFK26_Seqsk.Clone()
+            m_dtPrintOn = FK26.SummaryTable.Clone()
             For inti As Integer = 0 To wSelections.Length - 1
                 For intj As Integer = 0 To wSelections(inti).RowCount - 1
                     Dim wrowno As Integer = wSelections(inti).Row + intj
-                    m_dtPrintOn.ImportRow(gdtFK26_Seqsk.Rows(wrowno))
+                    m_dtPrintOn.ImportRow(FK26.SummaryTable.Rows(wrowno))
                 Next
             Next
             m_dtPrintOn.Columns.Add("Sumi", System.Type.GetType("System.Int32"))

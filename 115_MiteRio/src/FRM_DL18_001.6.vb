@@ -109,7 +109,7 @@ Partial Public Class FRM_DL18_001
 
                 ' Any DATA_KBN other than Uriage is printed as a payment slip.
                 Select Case CType(m_SeiqNow.drDen(denIdx).Item("DATA_KBN"), Integer)
-                    Case Com08.DenKbn.Uriage        '売上明細
+                    Case enmDataKbn.Uriage        '売上明細
                         If Print_OneDenpyo_Uri() < 0 Then
                             Exit Try
                         End If
@@ -439,7 +439,7 @@ Partial Public Class FRM_DL18_001
 
                 ' For this tax type the tax is shown as bracketed text, so no number format is
                 ' set.
-                If CType(m_drSeqsk.Item("TAX_PROC_FL"), Integer) = Com08.TaxTorikomiKbn.Tax3TouAgri Then
+                If CType(m_drSeqsk.Item("TAX_PROC_FL"), Integer) = FKDef.genmTaxProcFl.DenUti Then
                     xls.Cell("**消費税").Value = "(" & ToCurrency(m_drSeqsk.Item("IKKATUZEI")) & ")"
                 Else
                     xls.Cell("**消費税").Attr.Format = "#,##0"

@@ -430,6 +430,113 @@ ExitProc:
     End Function
 
     ''' <summary>
+    ''' 売上伝票の消費税行を出力(請求書）
+    ''' </summary>
+    ''' <param name="PI_dr">売上伝票データレコード</param>
+    ''' <returns> 0:実行成功   0以外:実行失敗</returns>
+    Private Function Print_MeisaiUriTax(ByRef PI_dr As DataRow) As Integer
+        Dim WV_Msg As String = ""
+        Print_MeisaiUriTax = -255
+        Try
+
+            Dim WV_CY As Integer = m_SeiqNow.cy
+            With XlsxReport1
+                '日付(MM/DD)
+                '----------------------------------
+                If m_SeiqNow.nowDenYmd <> CStr(PI_dr("DEN_YMD")).Trim() Then
+                    .Cell("**明細_月日", 0, WV_CY).Value = Com06.ToYMDFormat(PI_dr("DEN_YMD").ToString, Com06.FORMAT_DATE_TYPE.DOT_MD)
+                    m_SeiqNow.nowDenYmd = CStr(PI_dr("DEN_YMD")).Trim
+                End If
+
+                '伝票NO
+                '----------------------------------
+                If (m_SeiqNow.nowDataKbn <> CInt(PI_dr("DATA_KBN"))) Or _
+                     (m_SeiqNow.nowDenNo <> CInt(PI_dr("DEN_NO"))) Then
+                    .Cell("**明細_伝票NO", 0, WV_CY).Value = PI_dr("DEN_NO").ToString
+                    m_SeiqNow.nowDataKbn = CInt(PI_dr("DATA_KBN"))
+                    m_SeiqNow.nowDenNo = CInt(PI_dr("DEN_NO"))
+                End If
+
+                '品名１（消費税行の名称）
+                '----------------------------------
+                .Cell("**明細_品名１", 0, WV_CY).Value = CStr(PI_dr("HIN_NM1"))
+
+                '金額
+                '----------------------------------
+                If CDec(PI_dr("KIN")) <> 0 Then
+                    .Cell("**明細_金額", 0, WV_CY).Value = Com06.ToCurrency(PI_dr("KIN").ToString)
+                End If
+            End With
+
+            Return 0
+
+        Catch ex As Exception
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            WV_Msg = ex.Message & vbCrLf & vbCrLf & _
+                     st.GetMethod.ReflectedType.ToString & vbCrLf & _
+                     st.GetMethod.Name
+        Finally
+            If WV_Msg <> "" Then
+                MessageBox.Show(WV_Msg, C_XLS_SHEET_NM_SEI, _
+                                MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' 合計請求書の改ページ（ページ開始とヘッダー部の印字）
+    ''' </summary>
+    ''' <param name="PI_pageNo">ページ番号</param>
+    ''' <param name="PI_dr">請求書データレコード配列（入金グループ）</param>
+    ''' <returns> 0:実行成功   0以外:実行失敗</returns>
+    Private Function MakeNewPage_GokeiSeq(ByVal PI_pageNo As Integer, _
+                                          ByRef PI_dr() As DataRow) As Integer
+        Dim WV_Msg As String = ""
+        MakeNewPage_GokeiSeq = -255
+        Try
+            With XlsxReport1
+
+                Dim WV_SheetNm As String = C_XLS_SHEET_NM_GOKEI_HIKAE
+                If m_nowDocNm = C_XLS_SHEET_NM_SEI Then WV_SheetNm = C_XLS_SHEET_NM_GOKEI_SEI
+
+                '改ページ処理
+                If PI_pageNo <> 1 Then .Page.End()
+                .Page.Start(WV_SheetNm, "1")
+
+                'ヘッダー部（グループ先頭の請求先）
+                Dim drWork() As DataRow = m_dsSeq.Tables("SeqInfo").Select("SEQSK_CD ='" & CStr(PI_dr(0).Item("SEQSK_CD")) & "'", "")
+
+                .Cell("**自社名").Value = drWork(0).Item("KAISYA_NM").ToString
+                .Cell("**事業所名", 0, 0).Value = CType(drWork(0).Item("JIGYOU_NM"), String).Trim()
+                If m_Joken.injiHakkoYmd Then
+                    .Cell("**発行日タイトル").Value = "発行日"
+                    .Cell("**発行日").Value = ToYMDFormat(m_Joken.HakkoYmd, FORMAT_DATE_TYPE.JP_YMD)
+                End If
+                If Com06_DDto99(m_Joken.SimeYmd).EndsWith("99") Then
+                    .Cell("**締日").Value = ToYMDFormat(m_Joken.SimeYmd, FORMAT_DATE_TYPE.JP_YM) & "末日"
+                Else
+                    .Cell("**締日").Value = ToYMDFormat(m_Joken.SimeYmd, FORMAT_DATE_TYPE.JP_YMD)
+                End If
+                .Cell("**ページ番号").Value = PI_pageNo
+
+            End With
+
+            Return 0
+
+        Catch ex As Exception
+            Dim st As StackFrame = (New StackTrace).GetFrame(0)
+            WV_Msg = ex.Message & vbCrLf & vbCrLf & _
+                     st.GetMethod.ReflectedType.ToString & vbCrLf & _
+                     st.GetMethod.Name
+        Finally
+            If WV_Msg <> "" Then
+                MessageBox.Show(WV_Msg, C_XLS_SHEET_NM_SEI, _
+                                MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+        End Try
+    End Function
+
+    ''' <summary>
     ''' 請求先データを出力(合計請求書）
     ''' </summary>
     ''' <param name="PI_NyukinGrpKbn">入金グループ区分</param>

@@ -407,7 +407,7 @@ Module MDL_DL18_001
                 SQL.AppendLine(" SQ.WR_USER_NAME <> '9' AND ")
             End If
             SQL.AppendLine(" H.KEIJO_FL = " & 1 & " AND ")
-            SQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
+            SQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(FK26.gusrFK26_Joken.SimeYmd) & "' AND ")
             If m_Joken.injiTekiyo = True Then
                 SQL.AppendLine(" (DN.GENKAKE_FL = " & 1 & " OR B.DENKU_CD = '590') AND ")
             Else
@@ -493,7 +493,7 @@ Module MDL_DL18_001
                 SQL.AppendLine(" SQ.WR_USER_NAME <> '' AND ")
                 SQL.AppendLine(" SQ.WR_USER_NAME <> '9' AND ")
             End If
-            SQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "' AND ")
+            SQL.AppendLine(" H.SIME_YMD = '" & Com06_DDto99(FK26.gusrFK26_Joken.SimeYmd) & "' AND ")
             SQL.AppendLine(" DN.GENKAKE_FL = " & 1 & " AND ")
             SQL.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -1008,7 +1008,7 @@ Module MDL_DL18_001
             SQL.AppendLine(" (SEQSK_CD IN ('" & strSeqskCdJoken & "')) AND  ")
 
             SQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' AND ")
-            SQL.AppendLine(" SEIQ_YMD = " & Com06_DDto99(gusrFK26_Joken.SimeYmd) & "  ")
+            SQL.AppendLine(" SEIQ_YMD = " & Com06_DDto99(FK26.gusrFK26_Joken.SimeYmd) & "  ")
             SQL.AppendLine(" GROUP BY ")
             SQL.AppendLine(" SEQSK_CD, KAZEI_CD, ZEIRIT, SEIQ_YMD, KAZEI_RM ,ZEIRIT_KBN ")
 

@@ -654,19 +654,25 @@ class Executor:
             rows = cur.fetchall()
             self._catalog = {(r[0], r[1]): r[2:7] for r in rows}
             self._tables = {}
+            self._types = {}
             for r in rows:
                 self._tables.setdefault(r[7], set()).add(r[2].lower())
+                self._types[(r[7], r[2].lower())] = translate.declared_pg_type(r[3], r[4], r[5])
         return self._catalog
 
     def columns(self, table):
         self.catalog()
         return self._tables.get(table.lower())
 
+    def coltype(self, table, column):
+        self.catalog()
+        return self._types.get((table.lower(), column.lower()))
+
     def translate(self, text):
         key = (self.pgname, text)
         stmts = _translations.get(key)
         if stmts is None:
-            stmts = translate.translate_batch(text, self.columns)
+            stmts = translate.translate_batch(text, self.columns, self.coltype)
             if len(_translations) > 20000:
                 _translations.clear()
             _translations[key] = stmts

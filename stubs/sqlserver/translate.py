@@ -4,7 +4,10 @@
 # N'..', [brackets], COLLATE, table hints (UPDLOCK -> FOR UPDATE), UPDATE/DELETE ... FROM
 # with an alias, ISNULL(x, ''), ROUND(x, n, 1), DECIMAL without precision, GETDATE(),
 # @parameters, @@ROWCOUNT, CREATE TABLE (types mapped, declared names kept in tsql.columns),
-# BACKUP DATABASE, SET, BEGIN/COMMIT/ROLLBACK TRAN. Identifiers are folded to lower case and
+# BACKUP DATABASE, SET, BEGIN/COMMIT/ROLLBACK TRAN, comparison operators written with a blank
+# inside (< =), trailing blanks of string literals compared with = / <> / IN (SQL Server pads
+# the shorter side), bare NULLs in a UNION branch (typed as the other branches' column, else
+# PostgreSQL makes them text). Identifiers are folded to lower case and
 # quoted, so PostgreSQL sees them case-insensitively as SQL Server does.
 import re
 
@@ -77,6 +80,20 @@ def tokenize(sql):
 def sig(toks):
     """Tokens without whitespace."""
     return [t for t in toks if t.kind != "ws"]
+
+
+_SPACED_OPS = {("<", "="), (">", "="), ("<", ">")}
+
+
+def join_spaced_ops(toks):
+    """SQL Server reads "< =", "> =" and "< >" (a blank inside) as <=, >= and <>."""
+    out = []
+    for t in toks:
+        if out and t.kind == "op" and out[-1].kind == "op" and (out[-1].text, t.text) in _SPACED_OPS:
+            out[-1] = Tok("op", out[-1].text + t.text)
+            continue
+        out.append(t)
+    return out
 
 
 def qi(name):
@@ -224,7 +241,22 @@ def _lower_ident(node):
     return node
 
 
+def _rtrim_literal(e):
+    """'abc ' compared with = / <> / IN: SQL Server pads the shorter string with blanks, so
+    the literal's trailing blanks do not count (an all-blank literal is left as written)."""
+    if isinstance(e, exp.Literal) and e.is_string and e.this.rstrip(" ") and e.this.endswith(" "):
+        e.set("this", e.this.rstrip(" "))
+
+
 def _transform(node):
+    if isinstance(node, (exp.EQ, exp.NEQ)):
+        _rtrim_literal(node.this)
+        _rtrim_literal(node.expression)
+        return node
+    if isinstance(node, exp.In):
+        for e in node.expressions:
+            _rtrim_literal(e)
+        return node
     if isinstance(node, exp.Anonymous):
         name = str(node.this).upper()
         # a replaced node's arguments are not visited by sqlglot's transform: do it here
@@ -320,13 +352,14 @@ class Stmt:
         self.__dict__.update(kw)
 
 
-def translate_batch(text, columns=None):
+def translate_batch(text, columns=None, types=None):
     """T-SQL batch text -> list of Stmt. columns(table) gives the (lower-case) column names
-    of a table, used to qualify the target's columns in UPDATE/DELETE ... FROM."""
-    toks = sig(tokenize(text))
+    of a table, used to qualify the target's columns in UPDATE/DELETE ... FROM; types(table,
+    column) the PostgreSQL type of a column (or None), used to type bare NULLs in a UNION."""
+    toks = join_spaced_ops(sig(tokenize(text)))
     result = []
     for st in split_statements(toks):
-        info = {"columns": columns}
+        info = {"columns": columns, "types": types}
         st = prepass(st, info)
         if not st:
             continue
@@ -472,9 +505,67 @@ def _table_name_pg(toks):
     return qi(_last_name(toks))
 
 
+def _union_branches(node):
+    if isinstance(node, exp.Union):
+        return _union_branches(node.this) + _union_branches(node.expression)
+    while isinstance(node, (exp.Subquery, exp.Paren)):
+        node = node.this
+    return [node if isinstance(node, exp.Select) else None]
+
+
+def _item_type(sel, e, types):
+    """The type of a select item of a UNION branch, as far as it can be told: a number, a
+    CAST, or a column of one of the branch's tables."""
+    e = e.unalias()
+    if isinstance(e, exp.Literal) and not e.is_string:
+        return "integer" if e.this.isdigit() else "numeric"
+    if isinstance(e, exp.Cast):
+        return e.to.copy()
+    if isinstance(e, exp.Column) and types is not None and not isinstance(e.this, exp.Star):
+        col = e.name.lower()
+        qual = e.table.lower() if e.table else None
+        for a, t in _from_targets(sel):
+            if qual is None or qual == a:
+                typ = types(t, col)
+                if typ:
+                    return typ
+    return None
+
+
+def _type_union_nulls(tree, types):
+    """SQL Server types a bare NULL of a UNION branch by the other branches; PostgreSQL makes
+    two untyped NULLs text and then fails on a number in a later branch. Bare NULLs are cast
+    to the type a branch gives that column."""
+    for u in list(tree.find_all(exp.Union)):
+        branches = _union_branches(u)
+        if None in branches or len({len(b.expressions) for b in branches}) != 1:
+            continue
+        for i in range(len(branches[0].expressions)):
+            items = [b.expressions[i] for b in branches]
+            nulls = [e for e in items if isinstance(e.unalias(), exp.Null)]
+            if not nulls or len(nulls) == len(items):
+                continue
+            typ = None
+            for b, e in zip(branches, items):
+                if e not in nulls:
+                    typ = _item_type(b, e, types)
+                    if typ is not None:
+                        break
+            if typ is None:
+                continue
+            for e in nulls:
+                dt = typ.copy() if isinstance(typ, exp.DataType) else exp.DataType.build(typ, dialect="postgres")
+                cast = exp.Cast(this=exp.Null(), to=dt)
+                if isinstance(e, exp.Alias):
+                    e.set("this", cast)
+                else:
+                    e.replace(cast)
+
+
 def _select(toks, info):
     tree = _tsql_parse(_text(toks))
     names = _output_names(tree)
+    _type_union_nulls(tree, info.get("types"))
     sql = _pg(tree)
     lock = info.get("lock")
     if lock:
@@ -695,6 +786,17 @@ def _map_type(name, args):
     elif u == "FLOAT" and args and int(args[0]) <= 24:
         pg = "real"
     return pg, prec, scale, maxlen
+
+
+def declared_pg_type(typ, prec, scale):
+    """The PostgreSQL type of a column declared with T-SQL type typ (no length)."""
+    u = typ.upper()
+    if u in ("DECIMAL", "NUMERIC") and prec:
+        return "numeric(%d,%d)" % (prec, scale or 0)
+    pg = _TYPE_MAP.get(u)
+    if pg == "char":
+        return "bpchar"
+    return pg
 
 
 def _expr_pg(toks):
