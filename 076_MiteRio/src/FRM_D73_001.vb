@@ -165,7 +165,7 @@ Partial Public Class FRM_D73_001
             MDL_D73_001.m_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)
             MDL_D73_001.m_clsKoza = New CLS_M24_Koza(FK01.gcnnMain)
             MDL_D73_001.m_clsNengo = New CLS_C21_Nengo(FK01.gcnnMain)
-            MDL_D73_001.m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
+            MDL_D73_001.m_clsNyk = New ReceiptDataAccess(FK01.gcnnMain)
 
         Catch ex As Exception
             ' ※例外が発生した時の処理

@@ -6,9 +6,9 @@ Module MDL_D73_001
     Public m_clsToksk As CLS_M32_Toksk
     Public m_clsKoza As CLS_M24_Koza
     Public m_clsNengo As CLS_C21_Nengo
-    Public m_clsNyk As CLS_D71_Nyk
+    Public m_clsNyk As ReceiptDataAccess
 
-    Public m_NykHdList As New List(Of CLS_D71_Nyk.gtypNykHd)
+    Public m_NykHdList As New List(Of ReceiptDataAccess.ReceiptHeader)
 
     Private m_Kazei() As MDL_FK14.gtypFK14Kazei
     Private m_dtKoza As DataTable
@@ -31,7 +31,7 @@ Module MDL_D73_001
                             ByRef PO_ErrMsg As String) As Integer
 
         Dim sb As New System.Text.StringBuilder()
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
 
         Try
             '-----------------------------------
@@ -44,16 +44,16 @@ Module MDL_D73_001
             '-----------------------------------
             Dim dt As New DataTable
             ' MakeDt_ForShowData replaces dt with a new table that has the display columns.
-            If MakeDt_ForShowData(dt, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+            If MakeDt_ForShowData(dt, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
             ' Any setting other than nyusyukn is read as 振込入金明細.
             Select Case gunyFB_NYUKIN_FORMAT
 
-                Case enmFB_nyukinFormat.nyusyukn                         '入出金明細
-                    If ReadFbFile_nyusyu(PI_DirPath, dt, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                Case FKDef.genmFbNyukinFormat.nyusyu                         '入出金明細
+                    If ReadFbFile_nyusyu(PI_DirPath, dt, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
                 Case Else                                                '振込入金明細
-                    If ReadFbFile_furinyu(PI_DirPath, dt, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                    If ReadFbFile_furinyu(PI_DirPath, dt, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
             End Select
 
@@ -74,7 +74,7 @@ Module MDL_D73_001
                 'インポートファイルの振込日での「請求締日」時点の請求残の回収予定額を取得
                 KaisyuKin = 0
                 If CStr(dr("TOKSK_CD")).Trim() <> "" AndAlso _
-                    Read_YouKaisyuKin(CStr(dr("TOKSK_CD")).Trim(), CStr(dr("FURI_YMD")).Trim(), KaisyuKin, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                    Read_YouKaisyuKin(CStr(dr("TOKSK_CD")).Trim(), CStr(dr("FURI_YMD")).Trim(), KaisyuKin, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
                 dr("KAISYU_KIN") = KaisyuKin
 
                 '手数料額(先頭の振込手数料による手数料金額+それ以外の手数料相当額(明細上)としている）
@@ -102,7 +102,7 @@ Module MDL_D73_001
             'クラス領域への格納
             m_dtFB = dt
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message names the function where the exception was
@@ -125,7 +125,7 @@ PrcEnd:
     ''' <remarks></remarks>
     Private Function MakeDt_ForShowData(ByRef PO_dt As DataTable, ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
 
         Try
             '-----------------------------------
@@ -199,7 +199,7 @@ PrcEnd:
             PO_dt.Columns.Add("FB_FILE_NM", GetType(String))
             PO_dt.Columns("FB_FILE_NM").DefaultValue = ""
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -220,7 +220,7 @@ PrcEnd:
     ''' <remarks></remarks>
     Private Function ReadFbFile_nyusyu(ByVal PI_DirPath As String, ByRef PO_dt As DataTable, ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
 
         Dim bytAllData As String                    '読み込んだデータを格納
         Dim Leng As Integer                         '文字列数
@@ -308,7 +308,7 @@ PrcEnd:
                             recBd.Initialize(OneLine)
 
                             '振込日の和暦INTセット
-                            If m_clsNengo.WarekiYmd_ToSeirekiYmd(recBd.IriharaiYmd, recBd.IriharaiYmd_Seireki, PO_ErrMsg) < NORMAL Then
+                            If m_clsNengo.WarekiYmd_ToSeirekiYmd(recBd.IriharaiYmd, recBd.IriharaiYmd_Seireki, PO_ErrMsg) < RTN_OK Then
                                 ' Appends the record position to the message produced by the date
                                 ' conversion.
                                 PO_ErrMsg &= vbCrLf & "（データレコードの開始位置 = " & intRecCnt * 200 & "バイト）" & vbCrLf & vbCrLf & _
@@ -338,7 +338,7 @@ PrcEnd:
                             If recBdList.Count > 0 Then
                                 ' Rows reach the display table only when an "8" trailer is read.
                                 ' Data records that no trailer follows are never shown.
-                                If SetShowData_byNyusyu(recHD, recBdList, System.IO.Path.GetFileName(iFileList(fileCnt)), PO_dt, PO_ErrMsg) <> NORMAL Then GoTo PrcEnd
+                                If SetShowData_byNyusyu(recHD, recBdList, System.IO.Path.GetFileName(iFileList(fileCnt)), PO_dt, PO_ErrMsg) <> RTN_OK Then GoTo PrcEnd
                             End If
 
                             ' Blanking the header makes a "2" record that comes after a trailer,
@@ -370,7 +370,7 @@ PrcEnd:
                 End If
             Next
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -399,7 +399,7 @@ PrcEnd:
                                          ByRef PO_dt As DataTable, _
                                          ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
 
         Dim lst_Toksk As New List(Of CLS_M32_Toksk.gtypToksk)
         Dim lst_Koza As New List(Of CLS_M24_Koza.gtypKoza)
@@ -418,7 +418,7 @@ PrcEnd:
                 '-------------------------------------------------
                 '請求先検索(FB入金データの依頼人名、またはM32_Tosk.KOZA_NOから)
                 '-------------------------------------------------
-                If gunyFB_NYUKIN_SEARCH_SEQSK = enmFB_nyukinSearchSeqsk.SekiToksk Then  '請求先マスタから請求先を検索
+                If gunyFB_NYUKIN_SEARCH_SEQSK = FKDef.genmFbNyukinSearch.irainin Then  '請求先マスタから請求先を検索
 
                     '請求先名から取引先を検索
                     m_clsToksk.m_Joken.Initialize()
@@ -426,7 +426,7 @@ PrcEnd:
                     ' This path limits the name search to Oya. The 振込入金明細 path does not set OyaFl.
                     m_clsToksk.m_Joken.OyaFl = CLS_M32_Toksk.enmFindOyaFl.Oya
                     lst_Toksk.Clear()
-                    If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                    If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
                     '該当が1件の場合のみ画面表示
                     If lst_Toksk.Count = 1 Then
@@ -445,7 +445,7 @@ PrcEnd:
                     m_clsKoza.m_Joken.KozaSyu = PI_recHD.YokinSyumoku
                     m_clsKoza.m_Joken.KozaNo = PI_recHD.KozaNo
                     lst_Koza.Clear()
-                    If m_clsKoza.GetKoza(lst_Koza, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                    If m_clsKoza.GetKoza(lst_Koza, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
                     ' Only the first account row found is used to look up the customer.
                     If lst_Koza.Count > 0 Then
@@ -453,7 +453,7 @@ PrcEnd:
                         m_clsToksk.m_Joken.Initialize()
                         m_clsToksk.m_Joken.KozaCd = lst_Koza(0).KOZA_NO         '取引先検索時の口座コードセット
                         lst_Toksk.Clear()
-                        If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                        If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
                         '該当が1件の場合のみ画面表示
                         If lst_Toksk.Count = 1 Then
@@ -496,7 +496,7 @@ PrcEnd:
 
             Next
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -518,7 +518,7 @@ PrcEnd:
     ''' <remarks></remarks>
     Private Function ReadFbFile_furinyu(ByVal PI_DirPath As String, ByRef PO_dt As DataTable, ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
 
         Dim bytAllData As String                    '読み込んだデータを格納
         Dim Leng As Integer                         '文字列数
@@ -597,7 +597,7 @@ PrcEnd:
                             recBd.Initialize(OneLine)
 
                             '振込日の和暦INTセット
-                            If m_clsNengo.WarekiYmd_ToSeirekiYmd(recBd.IriharaiYmd, recBd.IriharaiYmd_Seireki, PO_ErrMsg) < NORMAL Then
+                            If m_clsNengo.WarekiYmd_ToSeirekiYmd(recBd.IriharaiYmd, recBd.IriharaiYmd_Seireki, PO_ErrMsg) < RTN_OK Then
                                 PO_ErrMsg &= vbCrLf & "（データレコードの開始位置 = " & intRecCnt * 200 & "バイト）" & vbCrLf & vbCrLf & _
                                     "ファイル : " & iFileList(fileCnt)
                                 GoTo PrcEnd
@@ -621,7 +621,7 @@ PrcEnd:
 
                             '一個のヘッダに紐づく明細レコードをSelect
                             If recBdList.Count > 0 Then
-                                If SetShowData_byFurinyu(recHD, recBdList, System.IO.Path.GetFileName(iFileList(fileCnt)), PO_dt, PO_ErrMsg) <> NORMAL Then GoTo PrcEnd
+                                If SetShowData_byFurinyu(recHD, recBdList, System.IO.Path.GetFileName(iFileList(fileCnt)), PO_dt, PO_ErrMsg) <> RTN_OK Then GoTo PrcEnd
                             End If
 
                             ' Blanking the header makes a "2" record that comes after a trailer,
@@ -651,7 +651,7 @@ PrcEnd:
                 End If
             Next
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -681,7 +681,7 @@ PrcEnd:
                                           ByRef PO_dt As DataTable, _
                                           ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
 
         Dim lst_Toksk As New List(Of CLS_M32_Toksk.gtypToksk)
         Dim lst_Koza As New List(Of CLS_M24_Koza.gtypKoza)
@@ -699,14 +699,14 @@ PrcEnd:
                 '-------------------------------------------------
                 '請求先検索(FB入金データの依頼人名、またはM32_Tosk.KOZA_NOから)
                 '-------------------------------------------------
-                If gunyFB_NYUKIN_SEARCH_SEQSK = enmFB_nyukinSearchSeqsk.SekiToksk Then  '請求先マスタから請求先を検索
+                If gunyFB_NYUKIN_SEARCH_SEQSK = FKDef.genmFbNyukinSearch.irainin Then  '請求先マスタから請求先を検索
 
                     '請求先名から取引先を検索
                     m_clsToksk.m_Joken.Initialize()
                     ' The name search here sets no OyaFl condition.
                     m_clsToksk.m_Joken.IraininNm = recBd.IraininNm
                     lst_Toksk.Clear()
-                    If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                    If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
                     '該当が1件の場合のみ画面表示
                     If lst_Toksk.Count = 1 Then
@@ -725,14 +725,14 @@ PrcEnd:
                     m_clsKoza.m_Joken.KozaSyu = PI_recHD.YokinSyumoku
                     m_clsKoza.m_Joken.KozaNo = PI_recHD.KozaNo
                     lst_Koza.Clear()
-                    If m_clsKoza.GetKoza(lst_Koza, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                    If m_clsKoza.GetKoza(lst_Koza, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
                     If lst_Koza.Count > 0 Then
 
                         m_clsToksk.m_Joken.Initialize()
                         m_clsToksk.m_Joken.KozaCd = lst_Koza(0).KOZA_NO         '取引先検索時の口座コードセット
                         lst_Toksk.Clear()
-                        If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < NORMAL Then GoTo PrcEnd
+                        If m_clsToksk.GetToksk(lst_Toksk, PO_ErrMsg) < RTN_OK Then GoTo PrcEnd
 
                         '該当が1件の場合のみ画面表示
                         If lst_Toksk.Count = 1 Then
@@ -775,7 +775,7 @@ PrcEnd:
 
             Next
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -808,7 +808,7 @@ PrcEnd:
                                     ByRef PO_ErrMsg As String) As Integer
 
         Dim sb As New System.Text.StringBuilder()
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
         Dim RtnDs As DataSet = Nothing
 
         Try
@@ -869,7 +869,7 @@ PrcEnd:
             sb.AppendLine(") AS R11 ")
 
             RtnDs = New DataSet
-            If gcnnMain.ExecuteAdapter(sb.ToString(), RtnDs, "") < NORMAL Then
+            If gcnnMain.ExecuteAdapter(sb.ToString(), RtnDs, "") < RTN_OK Then
                 PO_ErrMsg = "回収予定データの取得に失敗しました"
                 GoTo PrcEnd
             End If
@@ -880,7 +880,7 @@ PrcEnd:
                 PO_KaisyuKin = CDec(RtnDs.Tables(0).Rows(0)("YOU_KAISYU_KIN"))
             End If
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -934,11 +934,11 @@ PrcEnd:
     ''' <remarks></remarks>
     Public Function FncKousin(ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
         Dim intRtn As Integer
 
         Dim sb As New System.Text.StringBuilder()
-        Dim nyk As CLS_D71_Nyk.gtypNykHd
+        Dim nyk As ReceiptDataAccess.ReceiptHeader
 
         Try
             PO_ErrMsg = ""
@@ -950,7 +950,7 @@ PrcEnd:
             '================================================================================
             intRtn = MDL_FK14.FK14_SetKazeiInfo(m_Kazei, PO_ErrMsg)
             Select Case intRtn
-                Case NORMAL
+                Case RTN_OK
                 Case 15  'Error6=課税区分マスタのデータが空です。
                     PO_ErrMsg = "システムエラーです。" & vbCrLf & "（課税区分マスタのデータが空です。）"
                     GoTo PrcEnd
@@ -966,7 +966,7 @@ PrcEnd:
             intRtn = m_clsKoza.GetKoza(dsRider, "kozaMaster", PO_ErrMsg)
             ' The bank account master is read before the transaction starts. A failure here
             ' returns without inserting anything.
-            If intRtn < NORMAL Then
+            If intRtn < RTN_OK Then
                 PO_ErrMsg = "口座マスタの読み込みに失敗しました"
                 GoTo PrcEnd
             End If
@@ -976,7 +976,7 @@ PrcEnd:
             '================================================================================
             'ＤＢ登録処理の実施【入金データを一件ずつDBに登録する】
             '================================================================================
-            If gcnnMain.BeginTrans() <> NORMAL Then
+            If gcnnMain.BeginTrans() <> RTN_OK Then
                 PO_ErrMsg = "トランザクションの開始に失敗しました。"
                 GoTo PrcEnd
             End If
@@ -1000,14 +1000,14 @@ PrcEnd:
                     m_clsNyk.m_Joken.DenYmd_To = CStr(showDr("FURI_YMD"))
                     ' The total is compared through its string form.
                     m_clsNyk.m_Joken.TotalKin = CStr(CDec(showDr("NYU_TOTAL_KIN")))
-                    Dim lst_Nyuk As New List(Of CLS_D71_Nyk.gtypNykHd)
-                    ' A return of NORMAL is treated as an existing slip with the same customer,
-                    ' date and total. Any code above NORMAL lets the row proceed.
+                    Dim lst_Nyuk As New List(Of ReceiptDataAccess.ReceiptHeader)
+                    ' A return of RTN_OK is treated as an existing slip with the same customer,
+                    ' date and total. Any code above RTN_OK lets the row proceed.
                     intRtn = m_clsNyk.GetDenpyoLst(lst_Nyuk, PO_ErrMsg, True)
-                    If intRtn < NORMAL Then
+                    If intRtn < RTN_OK Then
                         PO_ErrMsg = "入金伝票の重複チェックに失敗しました"
                         GoTo PrcEnd
-                    ElseIf intRtn = NORMAL Then
+                    ElseIf intRtn = RTN_OK Then
                         '重複があった場合
                         If MessageBox.Show(CStr(showDr("TOKSK_NM")).Trim() & "（請求先ｺｰﾄﾞ" & CStr(showDr("TOKSK_CD")).Trim() & ") には同じ日付、同じ金額の入金伝票がありますが登録してもよろしいですか？" &
                         vbCrLf & vbCrLf & "(「はい」をクリックすると登録します。「いいえ」をクリックするとこの伝票は登録されません）",
@@ -1022,7 +1022,7 @@ PrcEnd:
                     '得意先情報を読み込む
                     '-----------------------------------------------------------------------
                     intRtn = m_clsToksk.GetOneToksk(CStr(showDr("TOKSK_CD")).Trim(), PO_ErrMsg, MstDef.defFindSiyoKbn.All)
-                    If intRtn <> NORMAL Then
+                    If intRtn <> RTN_OK Then
                         ' 15 is the not-found code. For other failures the message from
                         ' GetOneToksk is kept.
                         If intRtn = 15 Then
@@ -1035,20 +1035,20 @@ PrcEnd:
                     '-----------------------------------------------------------------------
                     '入金伝票情報のセット
                     '-----------------------------------------------------------------------
-                    nyk = New CLS_D71_Nyk.gtypNykHd
+                    nyk = New ReceiptDataAccess.ReceiptHeader
 
                     ' m_clsToksk.myData was filled by the GetOneToksk call above and must be used
                     ' before that shared instance runs another lookup.
                     intRtn = Make_NyuknDenpyo(showDr, m_clsToksk.myData, nyk, PO_ErrMsg)
-                    If intRtn <> NORMAL Then GoTo PrcEnd
+                    If intRtn <> RTN_OK Then GoTo PrcEnd
 
                     '入金伝票INSERT時の対象請求チェック
                     intRtn = Check_NyuknDenpyo(m_clsToksk.myData, nyk, PO_ErrMsg)
-                    If intRtn <> NORMAL Then GoTo PrcEnd
+                    If intRtn <> RTN_OK Then GoTo PrcEnd
 
                     Dim strSetNoHime As String = ""
                     intRtn = m_clsNyk.InsertOneDenpyo(nyk, strKousinYmdHms, False, PO_ErrMsg, strSetNoHime)
-                    If intRtn <> NORMAL Then GoTo PrcEnd
+                    If intRtn <> RTN_OK Then GoTo PrcEnd
 
                     ' Rolled-back headers stay in the list if a later row fails.
                     m_NykHdList.Add(nyk)
@@ -1060,7 +1060,7 @@ NextRow:
             'Commit
             gcnnMain.Commit()
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -1069,7 +1069,7 @@ NextRow:
             ' Finally also runs when the Try is left by GoTo PrcEnd. Any failure or cancel after
             ' BeginTrans therefore rolls back every slip inserted in this run, not just the
             ' current row.
-            If RtnCode <> NORMAL Then
+            If RtnCode <> RTN_OK Then
                 'ロールバック
                 gcnnMain.RollBack()
             End If
@@ -1090,13 +1090,13 @@ PrcEnd:
     ''' <remarks></remarks>
     Private Function Make_NyuknDenpyo(ByRef PI_showDr As DataRow, _
                                       ByRef PI_tokskRec As CLS_M32_Toksk.gtypToksk, _
-                                      ByRef PO_nykHd As CLS_D71_Nyk.gtypNykHd, _
+                                      ByRef PO_nykHd As ReceiptDataAccess.ReceiptHeader, _
                                       ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
         Dim SimeYmdArgs As FK01.gtypSimeYmdChkArgs
         Dim wk_KozaCd As String = ""                                        '明細.口座コードセット用
-        Dim nykBd As CLS_D71_Nyk.gtypNykBd
+        Dim nykBd As ReceiptDataAccess.ReceiptDetail
 
         Try
             PO_ErrMsg = ""
@@ -1104,7 +1104,7 @@ PrcEnd:
             '-----------------------------------------------------------------------
             '入金伝票情報のセット
             '-----------------------------------------------------------------------
-            PO_nykHd = New CLS_D71_Nyk.gtypNykHd
+            PO_nykHd = New ReceiptDataAccess.ReceiptHeader
             PO_nykHd.Initialize()
 
             '---------------------------------------------
@@ -1146,7 +1146,7 @@ PrcEnd:
             SimeYmdArgs.KET_KAISYU_NM(1) = Trim(PI_tokskRec.HONKET_KAISYU_NM)
 
             '口座の検索【口座Masterを検索することによりコードを取得】
-            If gunyFB_NYUKIN_SEARCH_SEQSK <> enmFB_nyukinSearchSeqsk.SekiToksk Then '（口座Master検索位置）銀行・支店・預金種目・口座番号で検索
+            If gunyFB_NYUKIN_SEARCH_SEQSK <> FKDef.genmFbNyukinSearch.irainin Then '（口座Master検索位置）銀行・支店・預金種目・口座番号で検索
                 ' Matches the account number as stored or with leading zeros removed, so a file
                 ' value of "0012345" finds a master row holding "0012345" or "12345". Only the
                 ' first match supplies KOZA_CD. With no match the lines keep a blank account code.
@@ -1197,7 +1197,7 @@ PrcEnd:
             '請求締日の算出
             If FK01.FK01_CalcSimeYmd(PO_nykHd.DEN_YMD, _
                                      SimeYmdArgs.SIME_TYPE, SimeYmdArgs.SIME_YMD, SimeYmdArgs.KET_MD, _
-                                     PO_nykHd.SIME_YMD) <> NORMAL Then
+                                     PO_nykHd.SIME_YMD) <> RTN_OK Then
                 PO_ErrMsg = "自動作成する入金データの請求締日の算出に失敗しました"
                 GoTo PrcEnd
             End If
@@ -1207,16 +1207,16 @@ PrcEnd:
             PO_nykHd.SIME_YMD = Com06_DDto99(PO_nykHd.SIME_YMD)
 
             PO_nykHd.INPMAN = gstrInpMan                                              '入力担当者コード
-            PO_nykHd.KousinSiji = CLS_D71_Nyk.enmKouSiji.Add
+            PO_nykHd.KousinSiji = ReceiptDataAccess.EditKind.Add
 
             '-----------------------------------------------------------------------
             '振込額
             '-----------------------------------------------------------------------
             If CDec(PI_showDr("FURI_KIN")) <> 0 Then
 
-                nykBd = New CLS_D71_Nyk.gtypNykBd
+                nykBd = New ReceiptDataAccess.ReceiptDetail
                 nykBd.Initialize()
-                nykBd.MEI_SEQ = PO_nykHd.Bd.Count + 1                           '明細連番= List(Of 明細のサイズ) + 1
+                nykBd.MEI_SEQ = PO_nykHd.Details.Count + 1                           '明細連番= List(Of 明細のサイズ) + 1
                 nykBd.LINE_NO = nykBd.MEI_SEQ                                   '行番号
                 nykBd.DENKU_CD = "610"                                          '伝区コード（現金）
                 nykBd.KIN = CDec(PI_showDr("FURI_KIN"))                                         '売上金額
@@ -1229,15 +1229,15 @@ PrcEnd:
 
                 ' Only in name-search mode is the payer name copied into the line remark, cut to
                 ' 20 by Com06_StrCut.
-                If gunyFB_NYUKIN_SEARCH_SEQSK = enmFB_nyukinSearchSeqsk.SekiToksk Then         '請求先マスタから検索時のみ備考にセット
+                If gunyFB_NYUKIN_SEARCH_SEQSK = FKDef.genmFbNyukinSearch.irainin Then         '請求先マスタから検索時のみ備考にセット
                     nykBd.BIKOU = Com06_StrCut(CStr(PI_showDr("IRAININ_NM")), 20, "L", False)   '備考１
                 End If
 
                 nykBd.INPMAN = gstrInpMan                                               '入力担当者コード
 
-                nykBd.KousinSiji = CLS_D71_Nyk.enmKouSiji.Add
+                nykBd.KousinSiji = ReceiptDataAccess.EditKind.Add
 
-                PO_nykHd.Bd.Add(nykBd)
+                PO_nykHd.Details.Add(nykBd)
 
             End If
 
@@ -1246,9 +1246,9 @@ PrcEnd:
             '-----------------------------------------------------------------------
             If CDec(PI_showDr("TESU_KIN")) <> 0 Then
 
-                nykBd = New CLS_D71_Nyk.gtypNykBd
+                nykBd = New ReceiptDataAccess.ReceiptDetail
                 nykBd.Initialize()
-                nykBd.MEI_SEQ = PO_nykHd.Bd.Count + 1                           '明細連番= List(Of 明細のサイズ) + 1
+                nykBd.MEI_SEQ = PO_nykHd.Details.Count + 1                           '明細連番= List(Of 明細のサイズ) + 1
                 nykBd.LINE_NO = nykBd.MEI_SEQ                                   '行番号
                 nykBd.DENKU_CD = "611"                                          '伝区コード
                 nykBd.KIN = CDec(PI_showDr("TESU_KIN"))                                         '売上金額
@@ -1264,9 +1264,9 @@ PrcEnd:
 
                 nykBd.INPMAN = gstrInpMan                                               '入力担当者コード
 
-                nykBd.KousinSiji = CLS_D71_Nyk.enmKouSiji.Add
+                nykBd.KousinSiji = ReceiptDataAccess.EditKind.Add
 
-                PO_nykHd.Bd.Add(nykBd)
+                PO_nykHd.Details.Add(nykBd)
             End If
 
             '-----------------------------------------------------------------------
@@ -1274,9 +1274,9 @@ PrcEnd:
             '-----------------------------------------------------------------------
             If CDec(PI_showDr("NEBI_KIN")) <> 0 Then
 
-                nykBd = New CLS_D71_Nyk.gtypNykBd
+                nykBd = New ReceiptDataAccess.ReceiptDetail
                 nykBd.Initialize()
-                nykBd.MEI_SEQ = PO_nykHd.Bd.Count + 1                           '明細連番= List(Of 明細のサイズ) + 1
+                nykBd.MEI_SEQ = PO_nykHd.Details.Count + 1                           '明細連番= List(Of 明細のサイズ) + 1
                 nykBd.LINE_NO = nykBd.MEI_SEQ                                   '行番号
                 nykBd.DENKU_CD = "617"                                          '伝区コード
                 nykBd.KIN = CDec(PI_showDr("NEBI_KIN"))                                         '売上金額
@@ -1298,12 +1298,12 @@ PrcEnd:
 
                 nykBd.INPMAN = gstrInpMan                                               '入力担当者コード
 
-                nykBd.KousinSiji = CLS_D71_Nyk.enmKouSiji.Add
+                nykBd.KousinSiji = ReceiptDataAccess.EditKind.Add
 
-                PO_nykHd.Bd.Add(nykBd)
+                PO_nykHd.Details.Add(nykBd)
             End If
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -1325,10 +1325,10 @@ PrcEnd:
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Function Check_NyuknDenpyo(ByRef PI_tokskRec As CLS_M32_Toksk.gtypToksk, _
-                                       ByRef PO_nykHd As CLS_D71_Nyk.gtypNykHd, _
+                                       ByRef PO_nykHd As ReceiptDataAccess.ReceiptHeader, _
                                        ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCode As Integer = NORMAL_ERROR
+        Dim RtnCode As Integer = RTN_ERR
 
         Try
 
@@ -1403,7 +1403,7 @@ PrcEnd:
                 End If
             End If
 
-            RtnCode = NORMAL
+            RtnCode = RTN_OK
 
         Catch ex As Exception
             Dim StackF As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

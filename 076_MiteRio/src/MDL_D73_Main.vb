@@ -6,6 +6,8 @@ Module MDL_D73_Main
 
     Private m_mutex As Mutex                                '多重起動チェック
 
+    Public m_frmSyori As FRM_COM09_001 = Nothing              '処理中表示
+
 
     <STAThread()>
     Public Sub Main()
