@@ -618,7 +618,7 @@ Partial Public Class FRM_D81_001
 
             ' Modeless and owned by this form. Each click builds a new window and stores it in
             ' m_frmYoteiItiran.
-            m_frmYoteiItiran = New FRM_FK17(False, txtSirskCd.Text, False)
+            m_frmYoteiItiran = New CollectionScheduleForm(False, txtSirskCd.Text, False)
             m_frmYoteiItiran.Show(Me)
 
         Catch ex As Exception

@@ -122,7 +122,7 @@ Partial Public Class FRM_D81_001
 
     Private m_Target As typTarget
 
-    Private m_frmYoteiItiran As FRM_FK17                '呼出し先Form（支払予定一覧）
+    Private m_frmYoteiItiran As CollectionScheduleForm                '呼出し先Form（支払予定一覧）
 
     Private m_nKyokaKbn_SirMst As Integer       '処理区分　(仕入先マスタメンテ)
     Private m_nKyokaKbn_NykInp As Integer       '処理区分　(入金入力)

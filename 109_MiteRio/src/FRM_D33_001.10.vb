@@ -53,11 +53,11 @@ Partial Public Class FRM_D33_001
             ' The slip is loaded by m_Target.DATA_NO, not by the text in txtDenNo. In quick edit,
             ' the box is filled from the loaded slip below.
             WW_Ret = m_clsSir.GetOneDenpyo(m_Target.DATA_NO, m_SirOld, PO_ErrMsg, False)
-            If WW_Ret <> FK_PRC_SUB_SPR.PRC_OK Then
+            If WW_Ret <> Com01Def.Com01Err.Ok Then
                 PO_FocusCtl = Me.txtDenNo
                 ' In quick edit the number came from a list, so "not found" means the slip was
                 ' deleted after it was listed.
-                If WW_Ret = FK_PRC_SUB_SPR.PRC_INV_ERR Then
+                If WW_Ret = Com01Def.Com01Err.Inv Then
                     If PI_IsQuickEdit = True Then
                         PO_ErrMsg = "指定された輸出入経費伝票は既に削除されています。" & vbCrLf & _
                                         "（仕入データヘッダ　データNo[" & CStr(m_Target.DATA_NO) & "]）"
@@ -113,9 +113,9 @@ Partial Public Class FRM_D33_001
 
                 ' A specific message is set only for INV_ERR. For any other failure, the message
                 ' stays as the lookup left it.
-                If WW_Ret <> FK_PRC_SUB_SPR.PRC_OK Then
+                If WW_Ret <> Com01Def.Com01Err.Ok Then
                     PO_FocusCtl = Me.txtDenNo
-                    If WW_Ret = FK_PRC_SUB_SPR.PRC_INV_ERR Then
+                    If WW_Ret = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
                                 "指定伝票の仕入先コード（" & m_SirNew.SIRSK_CD & "）が仕入先マスタから削除されているため、" & vbCrLf & _
                                 "処理を続行できません"
@@ -465,9 +465,9 @@ Partial Public Class FRM_D33_001
                     End If
             End Select
 
-            ' Reaching this line returns PRC_OK even when a check above has cleared EditValue or
+            ' Reaching this line returns Com01Err.Ok even when a check above has cleared EditValue or
             ' DbKousin. Any Exit Try before this line leaves the result at -255.
-            ErrCheck_Edit_1 = FK_PRC_SUB_SPR.PRC_OK
+            ErrCheck_Edit_1 = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             ' Frame 0 is this method, so the error text names this class and function.
@@ -615,11 +615,11 @@ Partial Public Class FRM_D33_001
 
             'SQL実行 (抽出結果 --> DataSet)
             WW_Ret = gcnnMain.ExecuteAdapter(WW_SQLstr, WW_Dset, "")
-            ' An Inv result returns PRC_INV_ERR with an empty message. Any other failure sets a
+            ' An Inv result returns Com01Err.Inv with an empty message. Any other failure sets a
             ' message and returns -255.
             If WW_Ret <> Com01Def.Com01Err.Ok Then
                 If WW_Ret = Com01Def.Com01Err.Inv Then
-                    GetChokusosaki_HindoMax = FK_PRC_SUB_SPR.PRC_INV_ERR
+                    GetChokusosaki_HindoMax = Com01Def.Com01Err.Inv
                 Else
                     PO_ErrMsg = "直送先マスタの読み込みに失敗しました。"
                 End If
@@ -648,7 +648,7 @@ Partial Public Class FRM_D33_001
             PO_Chokuso.FAXNO = Trim(CType(WW_Row("FAXNO"), String))
             PO_Chokuso.JIGYOU_CD = Trim(CType(WW_Row("JIGYOU_CD"), String))
 
-            GetChokusosaki_HindoMax = FK_PRC_SUB_SPR.PRC_OK
+            GetChokusosaki_HindoMax = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -750,11 +750,11 @@ Partial Public Class FRM_D33_001
                 WW_Recs.Add(WW_Dat)
             Next WW_RecCnt
             ' A non-OK result from the list screen returns -255 with no message.
-            If FK05.ShowSansyo(Me, "伝票No", WW_Rec, WW_Recs, PO_SelIdx) <> FK_PRC_SUB_SPR.PRC_OK Then
+            If FK05.ShowSansyo(Me, "伝票No", WW_Rec, WW_Recs, PO_SelIdx) <> Com01Def.Com01Err.Ok Then
                 Exit Try
             End If
 
-            ShowSansyoForDenNo = FK_PRC_SUB_SPR.PRC_OK
+            ShowSansyoForDenNo = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             Dim st As New StackTrace()

@@ -74,16 +74,16 @@ Partial Public Class FRM_D33_001
                     ' DanSuu 2 give iLast 5, nWrkCol 4 and nRow 0, 2, 4. A trailing partial record
                     ' is not read.
                     For nRow As Integer = 0 To nWrkCol Step .DanSuu
-                        With .Fld(SPD_1_Col.配賦済み輸出額_関税)
+                        With .Fld(fldId.HAIFU_KIN_KANZEI)
                             ' Each allocated field sits at its own row offset (.Dan) and column
                             ' (.Retu) inside the record. Uncommitted edits count only because
                             ' callers such as the save routines commit the cell editor first.
                             m_nHaifuTotal_Kanzei += SpdComm.GetCellValue_Decimal(spd1_Main, nRow + .Dan, .Retu)
                         End With
-                        With .Fld(SPD_1_Col.配賦済み輸出額_経費等)
+                        With .Fld(fldId.HAIFU_KIN_SYOKEIHI)
                             m_nHaifuTotal_Keihi += SpdComm.GetCellValue_Decimal(spd1_Main, nRow + .Dan, .Retu)
                         End With
-                        With .Fld(SPD_1_Col.配賦済み輸出額_その他)
+                        With .Fld(fldId.HAIFU_KIN_SONOTA)
                             m_nHaifuTotal_Sonota += SpdComm.GetCellValue_Decimal(spd1_Main, nRow + .Dan, .Retu)
                         End With
                     Next
@@ -309,12 +309,12 @@ Partial Public Class FRM_D33_001
                     ' date also consults SHA_FL.
                     Case Is >= wSimeYMD
                         If wSimeYMD_sir = wSimeYMD Then
-                            If m_Sihsk.SHA_FL = FKDef.genmSyoriFl.Ari Then
+                            If m_Sihsk.SHA_FL = FKDef.genmShaFl.Sumi Then
                                 ' With gunySIHAKYOKA_KBN = Ari the closed period only adds a
                                 ' warning the user must confirm. Otherwise the entry is refused
                                 ' and the Finally reports sErrMsg.
                                 If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
-                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                         sMsg &= wSimeYMD_disp & "の支払締切済みです。" & vbCrLf
                                         sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_disp & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                     Else
@@ -322,7 +322,7 @@ Partial Public Class FRM_D33_001
                                         sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_disp & "の支払締切処理及び支払書発行を行って下さい。）" & vbCrLf & vbCrLf
                                     End If
                                 Else
-                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                         sErrMsg = wSimeYMD_disp & "の支払締切済みです。" & vbCrLf
                                         sErrMsg &= "登録できません。"
                                     Else
@@ -333,7 +333,7 @@ Partial Public Class FRM_D33_001
                                 End If
                             Else
                                 If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
-                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                         sMsg &= wSimeYMD_disp & "の支払締切済みです。" & vbCrLf
                                         sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_disp & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                     Else
@@ -341,7 +341,7 @@ Partial Public Class FRM_D33_001
                                         sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_disp & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                     End If
                                 Else
-                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                         sErrMsg = wSimeYMD_disp & "の支払締切済みですので登録できません。"
                                     Else
                                         sErrMsg = wSimeYMD_disp & "の支払締切済みですので登録できません。" & vbCrLf
@@ -352,7 +352,7 @@ Partial Public Class FRM_D33_001
                             End If
                         Else
                             If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
-                                If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                     sMsg &= wSimeYMD_disp & "の支払締切済みです。" & vbCrLf
                                     sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_disp & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 Else
@@ -538,10 +538,10 @@ Partial Public Class FRM_D33_001
                     ' refuses the update. Without gunySIHAKYOKA_KBN = Ari it adds nothing at all.
                     Case Is >= wSimeYMD_old
                         If wSimeYMD_sir = wSimeYMD_old Then
-                            If m_Sihsk.SHA_FL = FKDef.genmSyoriFl.Ari Then
+                            If m_Sihsk.SHA_FL = FKDef.genmShaFl.Sumi Then
                                 If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
                                     '-- OKの場合
-                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                         sMsg &= wSimeYMD_old_disp & "の支払締切済みです。" & vbCrLf
                                         sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_old_disp & "の支払締切処理を行って下さい。）" & vbCrLf
                                     Else
@@ -551,7 +551,7 @@ Partial Public Class FRM_D33_001
                                 End If
                             Else
                                 If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
-                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                         sMsg &= wSimeYMD_old_disp & "の支払締切済みです。" & vbCrLf
                                         sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_old_disp & "の支払締切処理を行って下さい。）" & vbCrLf
                                     Else
@@ -562,7 +562,7 @@ Partial Public Class FRM_D33_001
                             End If
                         Else
                             If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
-                                If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                     sMsg &= wSimeYMD_old_disp & "の支払締切済みです。" & vbCrLf
                                     sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_old_disp & "の支払締切処理を行って下さい。）" & vbCrLf
                                 Else
@@ -580,10 +580,10 @@ Partial Public Class FRM_D33_001
                     Select Case wSimeYMD_sir
                         Case Is >= wSimeYMD_new
                             If wSimeYMD_sir = wSimeYMD_new Then
-                                If m_Sihsk.SHA_FL = FKDef.genmSyoriFl.Ari Then
+                                If m_Sihsk.SHA_FL = FKDef.genmShaFl.Sumi Then
                                     If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
                                         '-- OKの場合
-                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                             sMsg &= wSimeYMD_new_disp & "の支払締切済みです。" & vbCrLf
                                             sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_new_disp & "の支払締切処理を行って下さい。）" & vbCrLf
                                         Else
@@ -591,7 +591,7 @@ Partial Public Class FRM_D33_001
                                             sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_new_disp & "の支払締切処理及び支払書発行を行って下さい。）" & vbCrLf
                                         End If
                                     Else
-                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                             sErrMsg = wSimeYMD_new_disp & "の支払締切済みです。" & vbCrLf
                                             sErrMsg &= "修正できません。"
                                         Else
@@ -603,7 +603,7 @@ Partial Public Class FRM_D33_001
                                 Else
                                     If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
                                         '-- OKの場合
-                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                             sMsg &= wSimeYMD_new_disp & "の支払締切済みです。" & vbCrLf
                                             sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_new_disp & "の支払締切処理を行って下さい。）" & vbCrLf
                                         Else
@@ -611,7 +611,7 @@ Partial Public Class FRM_D33_001
                                             sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_new_disp & "の支払締切処理を行って下さい。）" & vbCrLf
                                         End If
                                     Else
-                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                        If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                             sErrMsg = wSimeYMD_new_disp & "の支払締切済みですので修正できません。"
                                         Else
                                             sErrMsg = wSimeYMD_new_disp & "の支払締切済みですので修正できません。" & vbCrLf
@@ -622,7 +622,7 @@ Partial Public Class FRM_D33_001
                                 End If
                             Else
                                 If gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
-                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmSyoHaraiIraiKbn.Nasi Then
+                                    If m_Sihsk.CHU_PRN_FL = FKDef.genmChuPrnFL.Nasi Then
                                         sMsg &= wSimeYMD_new_disp & "の支払締切済みです。" & vbCrLf
                                         sMsg &= "（[はい]を押下した場合は、再度" & wSimeYMD_new_disp & "の支払締切処理を行って下さい。）" & vbCrLf
                                     Else

@@ -81,7 +81,7 @@ Partial Public Class FRM_D33_001
                                 PO_FocusCtl = txtDenNo
                                 GoTo PROC_EXIT
                             End If
-                        Case C_NOTEXIST_SEARCH              'Result≠All データは存在しない
+                        Case C_NOTHING              'Result≠All データは存在しない
                         Case Else
                             '---DBアクセスエラー
                             GoTo PROC_EXIT
@@ -196,7 +196,7 @@ Partial Public Class FRM_D33_001
                     g_intRet = m_clsSir.GetOneDenpyo(m_Target.SIR_DATA_NO, UtiDen, PO_ErrMsg, True)
                     Select Case g_intRet
                         Case C_NORMAL                       'OK
-                        Case C_NOTEXIST_SEARCH              'Result≠All データは存在しない
+                        Case C_NOTHING              'Result≠All データは存在しない
                             PO_FocusCtl = txtSirDenNo : PO_ErrMsg = "指定された仕入伝票Noは存在していません。"
                             GoTo PROC_EXIT
                         Case Else
@@ -233,7 +233,7 @@ Partial Public Class FRM_D33_001
                     g_intRet = m_clsUri.GetOneDenpyo(m_Target.URI_DATA_NO, typUriDen, PO_ErrMsg, True)
                     Select Case g_intRet
                         Case C_NORMAL                       'OK
-                        Case C_NOTEXIST_SEARCH              'Result≠All データは存在しない
+                        Case C_NOTHING              'Result≠All データは存在しない
                             PO_FocusCtl = txtSirDenNo : PO_ErrMsg = "指定された売上伝票Noは存在していません。"
                             GoTo PROC_EXIT
                         Case Else

@@ -240,7 +240,7 @@ Partial Public Class FRM_D33_001
             If Not m_BgKousin.DenNoMsg = "" Then MessageBox.Show(m_BgKousin.DenNoMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
             ' Immediate printing is offered only after a save that returned Ok.
-            If m_nSokudenType <> enmSokudenType.Nasi Then
+            If m_nSokudenType <> enmSokudenType.None Then
                 Call Sokuden_NoWait()
             End If
 
@@ -287,10 +287,10 @@ Partial Public Class FRM_D33_001
                 ' 引数のPGが既に起動されているか調べる
                 RtnCode = FK01.FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
                 Select Case RtnCode
-                    Case FKDef.genmFkCheckHyojiPG.通常終了       '起動されていない
+                    Case FK01.CheckHyojiPG_Status.NotOpen       '起動されていない
                         nRet = 0
                         Exit Do
-                    Case FKDef.genmFkCheckHyojiPG.指定画面がすでに起動 '起動されている
+                    Case FK01.CheckHyojiPG_Status.MainForm '起動されている
                         '指定画面を最上位に表示する
                         If (FK01.FK01_FncToTopGamen(hWnd, PO_ErrMsg) < 0) Then
                             Exit Do

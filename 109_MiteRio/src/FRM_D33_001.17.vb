@@ -359,13 +359,13 @@ Partial Public Class FRM_D33_001
                             ' All four must be in the same row order and length.
                             If sender Is m_Ctrl_HinCdList(i) Then
                                 If m_Ctrl_HinCdList(i).Text.Trim <> "" Then
-                                    m_Ctrl_HinNm1List(i).Text = CType(sender, Ctl_GcCdBox).usrHin.HIN_NM.Trim
+                                    m_Ctrl_HinNm1List(i).Text = CType(sender, Ctl_GcCdBox).m_Nm1.Trim
                                     ' A filled code unlocks the name, spec and amount fields. The
                                     ' amount keeps its current value because it must be entered.
                                     m_Ctrl_HinNm1List(i).ReadOnly = False
                                     m_Ctrl_HinNm1List(i).TabStop = True
                                     m_Ctrl_HinNm1List(i).Modified = False
-                                    m_Ctrl_KikakuList(i).Text = CType(sender, Ctl_GcCdBox).usrHin.HIN_NM2.Trim
+                                    m_Ctrl_KikakuList(i).Text = CType(sender, Ctl_GcCdBox).m_Nm2.Trim
                                     m_Ctrl_KikakuList(i).ReadOnly = False
                                     m_Ctrl_KikakuList(i).TabStop = True
                                     m_Ctrl_KikakuList(i).Modified = False

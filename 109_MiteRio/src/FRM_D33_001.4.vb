@@ -421,7 +421,7 @@ Partial Public Class FRM_D33_001 : Inherits FRM_COM01_001
             FK01_WriteOpeLog("終了", "")
 
             ' 参照画面終了
-            EndSansyo()
+            FK03Sir.EndSansyo()
 
             'ウィンドウの位置・大きさをiniファイルへ書き込み
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CStr(CInt(Me.WindowState)))
@@ -629,8 +629,8 @@ Partial Public Class FRM_D33_001 : Inherits FRM_COM01_001
                 If Not txtDenNo.ReadOnly Then
                     e.Handled = True
                     ' Closes any lookup still open before opening a new one.
-                    EndSansyo()
-                    nRc = ShowSansyo(Me, list, 130, 384, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.OutOfUse)
+                    FK03Sir.EndSansyo()
+                    nRc = FK03Sir.ShowSansyo(Me, list, 130, 384, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.OutOfUse)
                     'amemo:オートカット時にメインフォームがクライアント領域だとフォーカスが移るが、同期の参照を呼んだ時くらいしか該当シーンがない？
                     FK01_FncToTopGamen(Me.Handle, "")
                     ' A result of 0 means a slip was chosen. Only the first returned row is used.
@@ -680,8 +680,8 @@ Partial Public Class FRM_D33_001 : Inherits FRM_COM01_001
                         ' screen in Edit_1 or Delete_1.
                         If Trim(txtDenNo.Text) = "" Then
 
-                            EndSansyo()
-                            nRc = ShowSansyo(Me, list, 130, 384, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.OutOfUse)
+                            FK03Sir.EndSansyo()
+                            nRc = FK03Sir.ShowSansyo(Me, list, 130, 384, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.OutOfUse)
                             'amemo:オートカット時にメインフォームがクライアント領域だとフォーカスが移るが、同期の参照を呼んだ時くらいしか該当シーンがない？
                             FK01_FncToTopGamen(Me.Handle, "")
                             If nRc = 0 Then

@@ -701,7 +701,7 @@ Partial Public Class FRM_D33_001
             m_SpdInfo.BlankCellValue = ""             '空セルの値
 
             'データ項目（転送する項目：空行の初期値があるかもしれない）
-            For _Cnt As Integer = 0 To fldId.end_data_fld - 1   '0～データ項目数
+            For _Cnt As Integer = 0 To fldId.Count_Dsp - 1   '0～データ項目数
 
                 With m_SpdInfo.Fld(_Cnt)
                     .Initialize()   '初期化（すべてのプロパティにデフォルト値を設定する。）
@@ -711,61 +711,61 @@ Partial Public Class FRM_D33_001
                     .IsSkip = False
                     .CanEditAsNewRow = False
                     Select Case _Cnt
-                        Case fldId.begin_form_disp_fld
+                        Case fldId.DENKU_RM
                             .Retu = 0                                                   '列番号
                             .CellStyleNm = C_STYLENAME_TEXT                             'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = ""                                         '追加行値
-                        Case fldId.tekiyokbn
+                        Case fldId.HIN_CD
                             .Retu = 1 : .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
-                        Case fldId.taikakbn
+                        Case fldId.HIN_NM1
                             .Retu = 2                                                   '列番号
                             .CellStyleNm = C_STYLENAME_TEXT                             'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = ""                                         '追加行値
-                        Case fldId.sirskcd
+                        Case fldId.KIKAKU
                             .Retu = 3                                                   '列番号
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT                             'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = ""                                         '追加行値
-                        Case fldId.hinkei_kin
+                        Case fldId.KIN
                             .Retu = 4                                                   '列番号
                             .CellStyleNm = C_STYLENAME_KIN                              'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = CDec(0)                                    '追加行値
-                        Case fldId.zei_ritu
+                        Case fldId.HAIFU_KIN_KANZEI
                             .Retu = 5                                                   '列番号
                             .CellStyleNm = C_STYLENAME_KIN                              'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = CDec(0)                                    '追加行値
                             .CanEditAsNewRow = True                                     '修正可否（新規行以外では常に修正不可）)"（1：YES)"
-                        Case fldId.zei_kin
+                        Case fldId.HAIFU_KIN_SYOKEIHI
                             .Retu = 6                                                   '列番号
                             .CellStyleNm = C_STYLENAME_KIN                              'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = CDec(0)                                    '追加行値
                             .CanEditAsNewRow = True                                     '修正可否（新規行以外では常に修正不可）)"（1：YES)"
-                        Case fldId.shohi_kin
+                        Case fldId.HAIFU_KIN_SONOTA
                             .Retu = 7                                                   '列番号
                             .CellStyleNm = C_STYLENAME_KIN                              'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = CDec(0)                                    '追加行値
                             .CanEditAsNewRow = True                                     '修正可否（新規行以外では常に修正不可）)"（1：YES)"
 
-                        Case fldId.kazei_kin
+                        Case fldId.HAIFU_KIN_GOKEI
                             .Retu = 8                                                  '列番号
                             .CellStyleNm = C_STYLENAME_KIN                              'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = CDec(0)                                    '追加行値
 
-                        Case fldId.tekiCd
+                        Case fldId.LOT_NO
                             .Retu = 9                                                   '列番号
                             .CellStyleNm = C_STYLENAME_TEXT                             'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = ""                                         '追加行値
-                        Case fldId.tekiNm
+                        Case fldId.LOT_RENBAN
                             .Retu = 10                                                   '列番号
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT                                 'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = ""                                         '追加行値
 
-                        Case fldId.KazeiSeisanKin1
+                        Case fldId.JUR
                             .Retu = 11                                                   '列番号
                             .CellStyleNm = C_STYLENAME_SUR                                 'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = CDec(0)                                    '追加行値
-                        Case fldId.KazeiSeisanKin2
+                        Case fldId.SUR
                             .Retu = 12
                             .CellStyleNm = C_STYLENAME_SUR                                 'ｽﾌﾟﾚｯﾄﾞｽﾀｲﾙ
                             .ValueAsNewRow = CDec(0)                                    '追加行値
@@ -798,10 +798,10 @@ Partial Public Class FRM_D33_001
             _PlusDan = -1
 
             'データ以外の項目
-            For _Cnt As Integer = fldId.begin_other_prg_fld To fldId.end_fld
+            For _Cnt As Integer = fldId.MEI_SEQ To fldId.BdLstIdx
 
                 '段を初期化
-                'fldId.のend_data_fldプラス１からfldId.end_fldまでは段ごとの項目なので
+                'fldId.のCount_DspからfldId.BdLstIdxまでは段ごとの項目なので
                 _PlusDan += 1
                 If _PlusDan > 0 Then
                     _PlusDan = 0
@@ -819,15 +819,15 @@ Partial Public Class FRM_D33_001
                     .CanEditAsNewRow = False
 
                     Select Case _Cnt
-                        Case fldId.old_siz
+                        Case fldId.MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER '画面表示されない項目なので項目の型にａｓる
                             .ValueAsNewRow = 0
 
-                        Case fldId.old_rec
+                        Case fldId.BdLstIdx
                             .CellStyleNm = C_STYLENAME_INTEGER '画面表示されない項目なので項目の型にａｓる
                             .ValueAsNewRow = 0
 
-                        ' Only old_siz and old_rec are expected in the hidden range; any other
+                        ' Only MEI_SEQ and BdLstIdx are expected in the hidden range; any other
                         ' field makes setup fail.
                         Case Else
                             PO_ErrMsg = "スプレッド項目情報の設定ロジックに不具合がありました。（→ SetSpdFldInfo）" & vbCrLf _
@@ -905,8 +905,8 @@ Partial Public Class FRM_D33_001
             PO_ErrMsg = ""
 
             '項目タイトル設定
-            With m_SpdInfo.Fld(fldId.sirskcd)
-                ' This depends on SetSpdInfo having run first, because it reads the sirskcd
+            With m_SpdInfo.Fld(fldId.KIKAKU)
+                ' This depends on SetSpdInfo having run first, because it reads the KIKAKU
                 ' field's Dan and Retu (Dan 0, column 3).
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
             End With

@@ -188,7 +188,7 @@ Partial Public Class FRM_D33_001
             ' 99,999,999,999, that is 11 integer digits and no decimals, shown with comma grouping
             ' and without the spin button.
             Select Case DanIdx
-                Case SpdComm2.ColIdxM_Nyu.Nyu_Yota
+                Case fldId.HAIFU_KIN_KANZEI
                     ' A cell that is not editable leaves m_curEditor as Nothing, and SetEditor
                     ' then exits before setting Tag.
                     If CellEditable = True Then
@@ -203,7 +203,7 @@ Partial Public Class FRM_D33_001
                         End With
                     End If
 
-                Case SpdComm2.ColIdxM_Nyu.Nyu_Kaku
+                Case fldId.HAIFU_KIN_SYOKEIHI
                     If CellEditable = True Then
                         With Me.txtEditorNum
                             .orgMinValue = -99999999999D
@@ -216,7 +216,7 @@ Partial Public Class FRM_D33_001
                         End With
                     End If
 
-                Case SpdComm2.ColIdxM_Nyu.Nyu_Rou
+                Case fldId.HAIFU_KIN_SONOTA
                     If CellEditable = True Then
                         With Me.txtEditorNum
                             .orgMinValue = -99999999999D
@@ -279,13 +279,13 @@ Partial Public Class FRM_D33_001
                 Case "Ctl_GcColorNum"                           '数値エディタの時の処理
                     wDecVal = SpdComm.GetCellValue_Decimal(Me.spd1_Main, m_curRow, m_curCol)
                     Select Case DanIdx
-                        Case SpdComm2.ColIdxM_Nyu.Nyu_Yota
+                        Case fldId.HAIFU_KIN_KANZEI
                             signValue = GrapeCity.Win.Editors.ValueSignControl.Positive
 
-                        Case SpdComm2.ColIdxM_Nyu.Nyu_Kaku
+                        Case fldId.HAIFU_KIN_SYOKEIHI
                             signValue = GrapeCity.Win.Editors.ValueSignControl.Positive
 
-                        Case SpdComm2.ColIdxM_Nyu.Nyu_Rou
+                        Case fldId.HAIFU_KIN_SONOTA
                             signValue = GrapeCity.Win.Editors.ValueSignControl.Positive
                     End Select
 
@@ -461,20 +461,20 @@ Partial Public Class FRM_D33_001
             'モディファイフラグがTrueならセルを更新
             If Mody = True Then
                 Select Case curDanIdx
-                    Case SpdComm2.ColIdxM_Nyu.Nyu_Yota
-                        With Me.m_SpdInfo.Fld(SpdComm2.ColIdxM_Nyu.Nyu_Yota)
+                    Case fldId.HAIFU_KIN_KANZEI
+                        With Me.m_SpdInfo.Fld(fldId.HAIFU_KIN_KANZEI)
                             Call SpdComm.SetCellValue_Decimal(Me.spd1_Main, wBaseDan + .Dan, .Retu, wDecVal, bSet)
                             If bSet Then Call SpdInput_On_HaifuKin(wBaseDan)
                         End With
 
-                    Case SpdComm2.ColIdxM_Nyu.Nyu_Kaku
-                        With Me.m_SpdInfo.Fld(SpdComm2.ColIdxM_Nyu.Nyu_Kaku)
+                    Case fldId.HAIFU_KIN_SYOKEIHI
+                        With Me.m_SpdInfo.Fld(fldId.HAIFU_KIN_SYOKEIHI)
                             Call SpdComm.SetCellValue_Decimal(Me.spd1_Main, wBaseDan + .Dan, .Retu, wDecVal, bSet)
                             If bSet Then Call SpdInput_On_HaifuKin(wBaseDan)
                         End With
 
-                    Case SpdComm2.ColIdxM_Nyu.Nyu_Rou
-                        With Me.m_SpdInfo.Fld(SpdComm2.ColIdxM_Nyu.Nyu_Rou)
+                    Case fldId.HAIFU_KIN_SONOTA
+                        With Me.m_SpdInfo.Fld(fldId.HAIFU_KIN_SONOTA)
                             Call SpdComm.SetCellValue_Decimal(Me.spd1_Main, wBaseDan + .Dan, .Retu, wDecVal, bSet)
                             If bSet Then Call SpdInput_On_HaifuKin(wBaseDan)
                         End With

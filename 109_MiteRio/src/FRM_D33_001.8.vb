@@ -70,28 +70,28 @@ Partial Public Class FRM_D33_001
                 ' looked up from row and column (both -1 by default).
                 SpdComm2.GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intGetField, 0)
                 Select Case intGetField
-                    Case EN_FLD.HAIFU
-                    Case EN_FLD.DEN_KBN, EN_FLD.SHO_CD, EN_FLD.SHO_NM, EN_FLD.KIKAKU, EN_FLD.KIN_GAKU, EN_FLD.LOTNO, EN_FLD.LOT_NO, EN_FLD.JYURYO, EN_FLD.SURYO
+                    Case fldId.HAIFU_KIN_GOKEI
+                    Case fldId.DENKU_RM, fldId.HIN_CD, fldId.HIN_NM1, fldId.KIKAKU, fldId.KIN, fldId.LOT_NO, fldId.LOT_RENBAN, fldId.JUR, fldId.SUR
                         Dim strTitle As String = ""
                         Select Case intGetField
-                            Case EN_FLD.DEN_KBN : strTitle = "伝区"
-                            Case EN_FLD.SHO_CD : strTitle = "商品コード"
-                            Case EN_FLD.SHO_NM : strTitle = "品名"
-                            Case EN_FLD.KIKAKU : strTitle = FK01.gstrKIKAKU_TITLE
-                            Case EN_FLD.LOTNO : strTitle = "LOTNO"
-                            Case EN_FLD.LOT_NO : strTitle = "LOT連番"
-                            Case EN_FLD.JYURYO : strTitle = "重量"
-                            Case EN_FLD.SURYO : strTitle = "数量"
-                            Case EN_FLD.KIN_GAKU : strTitle = "金額"
+                            Case fldId.DENKU_RM : strTitle = "伝区"
+                            Case fldId.HIN_CD : strTitle = "商品コード"
+                            Case fldId.HIN_NM1 : strTitle = "品名"
+                            Case fldId.KIKAKU : strTitle = FK01.gstrKIKAKU_TITLE
+                            Case fldId.LOT_NO : strTitle = "LOTNO"
+                            Case fldId.LOT_RENBAN : strTitle = "LOT連番"
+                            Case fldId.JUR : strTitle = "重量"
+                            Case fldId.SUR : strTitle = "数量"
+                            Case fldId.KIN : strTitle = "金額"
                         End Select
                         ' All read-only detail columns share one sentence, with only the title
                         ' changing.
                         lblSetumei.Text = "【" & strTitle & "】指定した配賦先伝票の明細情報です"
-                    Case EN_FLD.KANZEI
+                    Case fldId.HAIFU_KIN_KANZEI
                         lblSetumei.Text = "【配賦(関税)】再配賦ボタンをクリックすると関税が金額按分で配賦されます。手入力できます。"
-                    Case EN_FLD.YAKIN
+                    Case fldId.HAIFU_KIN_SYOKEIHI
                         lblSetumei.Text = "【配賦(諸経費)】再配賦ボタンをクリックすると諸経費が金額按分で配賦されます。手入力できます。"
-                    Case EN_FLD.SONOTA
+                    Case fldId.HAIFU_KIN_SONOTA
                         lblSetumei.Text = "【配賦(その他)】再配賦ボタンをクリックするとその他が金額按分で配賦されます。手入力できます。"
                 End Select
         End Select

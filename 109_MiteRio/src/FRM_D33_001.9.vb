@@ -192,12 +192,12 @@ Partial Public Class FRM_D33_001
                     m_Ctrl_RadioKanzeiList(i).BackColor = Color.Transparent
                 Next
 
-                ' Column labels and the tax-included amount column switch between purchase and
+                ' Column labels and the customs (関税) column switch between purchase and
                 ' sales meaning. The columns are found through m_SpdInfo, not by fixed index.
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.SURYO).Retu).Label = "仕入数量"
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.JYURYO).Retu).Label = "仕入重量"
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.KIN).Retu).Label = "仕入金額"
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.ZEIKOMIKIN).Retu).Visible = True
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.SUR).Retu).Label = "仕入数量"
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.JUR).Retu).Label = "仕入重量"
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.KIN).Retu).Label = "仕入金額"
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.HAIFU_KIN_KANZEI).Retu).Visible = True
                 lblHaifuGokei_Kanzei.Visible = True
                 lblHaifuGap_Kanzei.Visible = True
 
@@ -231,10 +231,10 @@ Partial Public Class FRM_D33_001
                     m_Ctrl_RadioKanzeiList(i).BackColor = CtlDef.lockedBackColor
                 Next
 
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.SURYO).Retu).Label = "売上数量"
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.JYURYO).Retu).Label = "売上重量"
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.KIN).Retu).Label = "売上金額"
-                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(FldPos.ZEIKOMIKIN).Retu).Visible = False
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.SUR).Retu).Label = "売上数量"
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.JUR).Retu).Label = "売上重量"
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.KIN).Retu).Label = "売上金額"
+                spd1.ActiveSheet.Columns(m_SpdInfo.Fld(fldId.HAIFU_KIN_KANZEI).Retu).Visible = False
                 lblHaifuGokei_Kanzei.Visible = False
                 lblHaifuGap_Kanzei.Visible = False
                 ' 関税がない場合はその他～を上の段にあげる

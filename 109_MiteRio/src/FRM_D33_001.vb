@@ -93,6 +93,8 @@ Partial Public Class FRM_D33_001
     ''' This constant is declared without As, so its type is taken from the literal 1 and is
     ''' Integer.
     ''' </summary>
+    ' 全角スペース（KeyPress で Space キーとして扱う）
+    Private Const C_MARK_ZENKAKU_SPACE As Char = "　"c
     Private Const C_SPD_DANSUU_ONELINE = 1
     Private Const C_SIR_DENPYOUZEI_HINMEI As String = "消費税"        '2019/10/01 軽減税率対応
     ''' <summary>

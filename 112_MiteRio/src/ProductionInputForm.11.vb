@@ -90,48 +90,48 @@ Partial Public Class ProductionInputForm
                 Call SpdComm2.GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intFldIdx, intDanIdx)
 
                 Select Case intFldIdx
-                    Case spd_Body_Col_No.Sagyou   '削除
+                    Case fldId.DelChk   '削除
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
-                    Case spd_Body_Col_No.Densyu    '伝区
+                    Case fldId.DENKU_RM    '伝区
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    Case spd_Body_Col_No.Code   'コード
+                    Case fldId.HIN_CD   'コード
                         lblSetumei.Text = "【材料商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
-                    Case spd_Body_Col_No.Hin1 '品名
+                    Case fldId.HIN_NM1 '品名
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
-                    Case spd_Body_Col_No.Kikaku '規格
+                    Case fldId.KIKAKU '規格
                         lblSetumei.Text = "【" & gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & gstrKIKAKU_TITLE & "が自動設定されます"
-                    Case spd_Body_Col_No.Sou_Nm, spd_Body_Col_No.Sou   '倉庫
+                    Case fldId.SOUKO_RM, fldId.SOUKO_CD   '倉庫
                         '---- 倉庫を使用する場合 -----
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます。 F4=倉庫別在庫一覧画面、space=倉庫参照"
                         End If
-                    Case spd_Body_Col_No.LotNo  'ＬＯＴ№
+                    Case fldId.LOT_NO  'ＬＯＴ№
                         lblSetumei.Text = "【LOTNo】ロット管理商品の場合に入力します"
-                    Case spd_Body_Col_No.LotRnk '連番
+                    Case fldId.LOT_RENBAN '連番
                         lblSetumei.Text = "【LOT連番】LOTNo入力時に自動表示されます"
-                    Case spd_Body_Col_No.SellByYmd  '賞味期限
+                    Case fldId.SELL_BY_YMD  '賞味期限
                         lblSetumei.Text = "【賞味期限】LOTNo入力時に自動表示されます"
-                    Case spd_Body_Col_No.GtankaFl   '単価区分
+                    Case fldId.G_TANKA_FL   '単価区分
                         lblSetumei.Text = "【原単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できます。この指定に応じて発注金額が自動計算されます"
-                    Case spd_Body_Col_No.SuuSiyou   '数量（指示）
+                    Case fldId.KOUSEI_SUR   '数量（指示）
                         lblSetumei.Text = "【構成数量】完成品１つに要する部品の数量を入力します"
-                    Case spd_Body_Col_No.SuuYoteiMi '数量（予定)
+                    Case fldId.SUR '数量（予定)
                         lblSetumei.Text = "【所要数量】自動的に計算されますので基本的には入力不要です"
-                    Case spd_Body_Col_No.Tani   '単位
+                    Case fldId.TANI_NM   '単位
                         lblSetumei.Text = "【単位】材料商品コード入力時にマスタの単位が自動設定されます"
-                    Case spd_Body_Col_No.JuuSiyou   '重量（指示）
+                    Case fldId.KOUSEI_JUR   '重量（指示）
                         lblSetumei.Text = "【構成重量】完成品１つに要する部品の重量を入力します"
-                    Case spd_Body_Col_No.JuuYoteiMi '重量（予定）
+                    Case fldId.JUR '重量（予定）
                         lblSetumei.Text = "【所要重量】自動的に計算されますので基本的には入力不要です"
-                    Case spd_Body_Col_No.Tanka  '単価
+                    Case fldId.TANKA  '単価
                         lblSetumei.Text = "【払出単価】材料商品コード入力時に商品の売上原価計算法に応じて自動設定されます"
-                    Case spd_Body_Col_No.Kin    '金額
+                    Case fldId.KIN    '金額
                         lblSetumei.Text = "【払出金額】自動的に計算されますので基本的には入力不要です"
-                    Case spd_Body_Col_No.Bikou1 '備考１
+                    Case fldId.BIKOU '備考１
                         lblSetumei.Text = "【備考１】この明細に関するコメント等を入力します"
-                    Case spd_Body_Col_No.Bikou2 '備考２
+                    Case fldId.BIKOU2 '備考２
                         lblSetumei.Text = "【備考２】この明細に関するコメント等を入力します"
-                    Case spd_Body_Col_No.Check  'チェックマーク
+                    Case fldId.CHECK_MK  'チェックマーク
                         lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
                 End Select
         End Select

@@ -152,37 +152,37 @@ Partial Public Class ProductionInputForm
                 'グリッド行ループ
                 For WW_RowIdx = 0 To WW_RowCnt - .DanSuu + 1 Step .DanSuu
 
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_MeiSakujo)                                '削除
+                    With .Fld(fldId.DelChk)                                '削除
                         WW_Delete = SpdComm.GetCellValue_Boolean(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
                     '
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_CmnFlg)
+                    With .Fld(fldId.DENKU_CD)
                         WW_Text = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
                     FK07.FK07_GetDenkuIdx(m_Denku, WW_Text)
 
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_HinBn)
+                    With .Fld(fldId.HIN_CD)
                         WW_Btu_HinCd = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
 
                     Select Case FK01.gunyUSE_SOUKO
                         Case FKDef.genmKyokaKbn.Ari                            '使用
 
-                            With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_HnsKbn)
+                            With .Fld(fldId.SOUKO_CD)
                                 WW_Btu_NyuSyuKbn = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                             End With
 
                     End Select
 
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_TankaKbn)
+                    With .Fld(fldId.G_TANKA_FL)
                         WW_Btu_TankaKbn = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
 
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_GenStDate)
+                    With .Fld(fldId.Hin_GENKA_HOU)
                         WW_Btu_GenStDate = SpdComm.GetCellValue_Integer(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
 
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_Tanka)
+                    With .Fld(fldId.TANKA)
                         WW_Btu_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
 
@@ -272,29 +272,29 @@ Partial Public Class ProductionInputForm
                     WW_Btu_BD_SetFlg_Suryo = False
                     WW_Btu_BD_SetFlg_Jyuryo = False
 
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_MeiSakujo)                                '削除
+                    With .Fld(fldId.DelChk)                                '削除
                         WW_Delete = SpdComm.GetCellValue_Boolean(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_CmnFlg)
+                    With .Fld(fldId.DENKU_CD)
                         WW_Btu_BD_CmnFlg = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_HinBn)
+                    With .Fld(fldId.HIN_CD)
                         WW_Btu_BD_HinCd = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_SuryoCalc)
+                    With .Fld(fldId.KOUSEI_SUR)
                         WW_Btu_BD_SuryoCalc = SpdComm.GetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_JuryoCalc)
+                    With .Fld(fldId.KOUSEI_JUR)
                         WW_Btu_BD_JuryoCalc = SpdComm.GetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
                     '
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_TankaKbn)
+                    With .Fld(fldId.G_TANKA_FL)
                         WW_Btu_BD_TankaKbn = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_Tanka)
+                    With .Fld(fldId.TANKA)
                         WW_Btu_BD_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_Genka_SiireKingakuHasu)                 '金額端数
+                    With .Fld(fldId.Hin_KNG_HSU_FL)                 '金額端数
                         WW_Btu_BD_SiireKingakuHasu = CType(SpdComm.GetCellValue_Integer(spd1_Main, WW_RowIdx + .Dan, .Retu), FKDef.genmKngHsuFl)
                     End With
 
@@ -307,14 +307,14 @@ Partial Public Class ProductionInputForm
 
                         ' The flag variable passed here is what the code below tests to decide
                         ' whether the amount is recalculated and the line counted.
-                        With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_Suryo)                              '数量
+                        With .Fld(fldId.SUR)                              '数量
                             SpdComm.SetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu, WW_Set_BD_Suryo, WW_Btu_BD_SetFlg_Suryo)
                         End With
 
                         '重量の再計算と再セット
                         Call AutoCalc_Jur(PI_PrdSur, WW_Btu_BD_JuryoCalc, WW_Set_BD_Juryo)
 
-                        With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_Juryo)                              '重量
+                        With .Fld(fldId.JUR)                              '重量
                             SpdComm.SetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu, WW_Set_BD_Juryo, WW_Btu_BD_SetFlg_Jyuryo)
                         End With
 
@@ -332,7 +332,7 @@ Partial Public Class ProductionInputForm
                                     WW_Btu_BD_SiireKingakuHasu,
                                     WW_Set_BD_Genka)
 
-                        With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_Genka)                  '原価金額
+                        With .Fld(fldId.KIN)                  '原価金額
                             SpdComm.SetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu, WW_Set_BD_Genka, False)
                         End With
                     End If
@@ -407,16 +407,16 @@ Partial Public Class ProductionInputForm
 
                     WW_Btu_BD_SetFlg_Jyuryo = False
 
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_MeiSakujo)                                '削除
+                    With .Fld(fldId.DelChk)                                '削除
                         WW_Delete = SpdComm.GetCellValue_Boolean(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_CmnFlg)
+                    With .Fld(fldId.DENKU_CD)
                         WW_Btu_BD_CmnFlg = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_HinBn)
+                    With .Fld(fldId.HIN_CD)
                         WW_Btu_BD_HinCd = SpdComm.GetCellValue_String(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
-                    With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_JuryoCalc)
+                    With .Fld(fldId.KOUSEI_JUR)
                         WW_Btu_BD_JuryoCalc = SpdComm.GetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu)
                     End With
 
@@ -426,7 +426,7 @@ Partial Public Class ProductionInputForm
                         '重量の再計算と再セット
                         Call AutoCalc_Jur(PI_PrdSur, WW_Btu_BD_JuryoCalc, WW_Set_BD_Juryo)
 
-                        With .Fld(ProductionSlipStore.SPR1_OFST.Col_BD_Juryo)                              '重量
+                        With .Fld(fldId.JUR)                              '重量
                             SpdComm.SetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu, WW_Set_BD_Juryo, WW_Btu_BD_SetFlg_Jyuryo)
                         End With
 
@@ -784,7 +784,7 @@ Partial Public Class ProductionInputForm
                     PO_GenZaiko.JituJur = WW_Zaiko.ST_KAZN_JUR + WW_Ruikei.JUR
 
                     '有効在庫数の算出
-                    If FK01.gunyYUKOUZAIKO_KBN = FKDef.AvailableStockKind.Yes Then
+                    If FK01.gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
                         '有効在庫使用区分がありの場合、発注残数を含める。
                         PO_GenZaiko.YukoSur = WW_Zaiko.ST_KAZN_SUR + WW_Ruikei_Tan.SUR + WW_HtuZanSur - WW_JyuZanSur
                         ' Example: opening 100, adjusted sum 25, purchase backlog 12, sales

@@ -328,7 +328,7 @@ Partial Public Class ProductionInputForm
                         .SyukkaSumiJur = uTotalZaiko_Moto.SYUKKA_JUR
                         ' Available stock uses the undated total. With base 100, Moto 20,
                         ' allocation 5 and orders 30, Yes gives 95 and otherwise 90.
-                        If gunyYUKOUZAIKO_KBN = AvailableStockKind.Yes Then
+                        If gunyYUKOUZAIKO_KBN = FKDef.genmYukoZaikoKbn.Yes Then
                             .YukoSur = CDec(RS.Tables(0).Rows(I).Item("ST_KAZN_SUR")) + uTotalZaiko_Moto.SUR + HtuZanSur - JyuZanSur
                             .YukoJur = CDec(RS.Tables(0).Rows(I).Item("ST_KAZN_JUR")) + uTotalZaiko_Moto.JUR + HtuZanJur - JyuZanJur
                         Else

@@ -147,7 +147,7 @@ Partial Public Class ProductionInputForm
                 Next
             End With
 
-            If ShowSansyo(Me, "伝票No", typSpdCols, prdDataLst, PO_SelIdx) <> 0 Then
+            If FK05.ShowSansyo(Me, "伝票No", typSpdCols, prdDataLst, PO_SelIdx) <> 0 Then
                 Exit Function
             End If
 

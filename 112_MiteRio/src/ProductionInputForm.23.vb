@@ -10,6 +10,11 @@ Partial Public Class ProductionInputForm
 
 #Region "定数／変数／構造体定義"
 
+    ' No cell for the error focus (m_BgKousin.FocusRow/FocusCol take -1 as none)
+    Private Const C_ERR_ROW_NOTHING As Integer = -1
+    Private Const C_ERR_COL_NOTHING As Integer = -1
+    ' 伝区: 材料
+    Private Const gc_strDK_ZAI As String = "A11"
     '画面状態制御用
     '生産データクラス
     '== 修正 ST 2018.04.27
@@ -41,7 +46,7 @@ Partial Public Class ProductionInputForm
                                 ByRef PO_ErrMsg As String) As Integer
         ' Stays NG unless every check passes. Every Exit Try leaves it unchanged, so only reaching
         ' the end returns OK.
-        Dim w_Ret As Integer = C_RET_NG
+        Dim w_Ret As Integer = RTN_NG
         Dim w_Result As Integer
 
         Dim w_PrdList As New List(Of ProductionSlipStore.ProductionHeader)
@@ -88,13 +93,13 @@ Partial Public Class ProductionInputForm
                     .DenNo_Fr = txtDenNo.Text
                     .DenNo_To = txtDenNo.Text
                 End With
-                ' 15 means no slip with this number exists, and C_RET_OK means one does. Any other
+                ' 15 means no slip with this number exists, and RTN_OK means one does. Any other
                 ' result ends validation with the message from the lookup.
                 w_Result = _productionRecord.GetDenpyoLst(w_PrdList, PO_ErrMsg, True)
                 Select Case w_Result
                     Case 15
                         '0件の場合は特に返る必要なし
-                    Case C_RET_OK
+                    Case RTN_OK
                         ' The default button is No, so pressing Enter does not accept a duplicate
                         ' slip number.
                         If MessageBox.Show("入力された伝票Noは既に存在していますが、" & C_CRLF & _
@@ -260,18 +265,18 @@ Partial Public Class ProductionInputForm
 
                         ' Editability is read from the grid cells. Values in locked cells never
                         ' raise a sign warning.
-                        Dim w_SurIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(C_COL_SUR).Dan, m_SpdInfo.Fld(C_COL_SUR).Retu)
-                        Dim w_JurIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(C_COL_JUR).Dan, m_SpdInfo.Fld(C_COL_JUR).Retu)
-                        Dim w_TankaIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(C_COL_TANKA).Dan, m_SpdInfo.Fld(C_COL_TANKA).Retu)
-                        Dim w_KinIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(C_COL_KIN).Dan, m_SpdInfo.Fld(C_COL_KIN).Retu)
+                        Dim w_SurIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+                        Dim w_JurIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
+                        Dim w_TankaIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
+                        Dim w_KinIsEdittable As Boolean = GetCellState_Editable(spd1_Main, w_Sr + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
 
                         ' Only material lines require a product code, warehouse, lot number and
                         ' stock check.
                         Select Case Trim(.Bd(w_Lngi_i).DENKU_CD)
                             Case gc_strDK_ZAI '    As String = "A11"   '材料
                                 If Trim(.Bd(w_Lngi_i).HIN_CD) = "" Then
-                                    PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_SYOHIN).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(C_COL_SYOHIN).Retu
+                                    PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                     PO_ErrMsg = "商品コードを入力して下さい。"
                                     Exit Try
                                 End If
@@ -285,8 +290,8 @@ Partial Public Class ProductionInputForm
                                 If .Bd(w_Lngi_i).SOUKO_CD.Trim = "" Then
                                     Select Case Trim(.Bd(w_Lngi_i).DENKU_CD)
                                         Case gc_strDK_ZAI '    As String = "A11"   '材料
-                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_SOUKO_CD).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(C_COL_SOUKO_CD).Retu
+                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.SOUKO_CD).Retu
                                             PO_ErrMsg = "この明細の商品は在庫管理要否＝要のため、倉庫を入力して下さい。"
                                             Exit Try
                                         Case Else
@@ -303,8 +308,8 @@ Partial Public Class ProductionInputForm
                                     ' A lot-managed material line with no lot number blocks the
                                     ' save. A filled one goes on to the receipt-date warning.
                                     If .Bd(w_Lngi_i).LOT_NO.Trim = "" Then
-                                        PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_LOT_NO).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(C_COL_LOT_NO).Retu
+                                        PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.LOT_NO).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.LOT_NO).Retu
                                         PO_ErrMsg = "材料商品のLOTNoを入力して下さい。"
 
                                         Exit Try
@@ -314,8 +319,8 @@ Partial Public Class ProductionInputForm
                                         ' fixed-width year-first form. A later receipt date asks
                                         ' the user rather than blocking.
                                         If txtStartYmd.Text < .Bd(w_Lngi_i).LOT_IN_YMD Then
-                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_LOT_NO).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(C_COL_LOT_NO).Retu
+                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.LOT_NO).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.LOT_NO).Retu
 
                                             ' The form is re-enabled so the grid can show the
                                             ' editor on the offending cell while the question is
@@ -382,8 +387,8 @@ Partial Public Class ProductionInputForm
 
                                         Case 200
                                         Case Else
-                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_SYOHIN).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(C_COL_SYOHIN).Retu
+                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
 
                                             Exit Try
                                     End Select
@@ -393,8 +398,8 @@ Partial Public Class ProductionInputForm
                                     ' check's message at the product cell.
                                     If w_Result <> 0 Then
                                         If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
-                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_SYOHIN).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(C_COL_SYOHIN).Retu
+                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
 
                                             Me.Enabled = True
                                             Call HideEditor(False)
@@ -415,8 +420,8 @@ Partial Public Class ProductionInputForm
                                                 Exit Try
                                             End If
                                         Else
-                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_SYOHIN).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(C_COL_SYOHIN).Retu
+                                            PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
 
                                             Exit Try
                                         End If
@@ -582,8 +587,8 @@ Partial Public Class ProductionInputForm
 
                                 ' Sign warnings point at the slip-type cell, since the expected
                                 ' signs come from the slip type.
-                                PO_ErrRow = w_Sr + m_SpdInfo.Fld(C_COL_DENKU_CD).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(C_COL_DENKU_CD).Retu
+                                PO_ErrRow = w_Sr + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
 
                                 Me.Enabled = True
                                 Call HideEditor(False)
@@ -624,8 +629,8 @@ Partial Public Class ProductionInputForm
             '2012.08.27
             If m_BdTotal.LineCnt = 0 Then
                 ' An empty slip points at the product cell of the first line.
-                PO_ErrRow = 0 + m_SpdInfo.Fld(C_COL_SYOHIN).Dan
-                PO_ErrCol = m_SpdInfo.Fld(C_COL_SYOHIN).Retu
+                PO_ErrRow = 0 + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                 PO_ErrMsg = "明細を1行以上入力して下さい。"
                 Exit Try
             End If
@@ -633,13 +638,13 @@ Partial Public Class ProductionInputForm
             If m_BdTotal.LineCnt > 200 Then
                 ' More than 200 lines points at the slip-type cell of the last entry. Example: 201
                 ' entries with DanSuu 2 give row 400 plus the field's Dan offset.
-                PO_ErrRow = (m_PrdNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(C_COL_DENKU_CD).Dan
-                PO_ErrCol = m_SpdInfo.Fld(C_COL_DENKU_CD).Retu
+                PO_ErrRow = (m_PrdNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                 PO_ErrMsg = "明細が" & 200 & "行を超えています。"
                 Exit Try
             End If
 
-            w_Ret = C_RET_OK
+            w_Ret = RTN_OK
         Catch ex As Exception
             ' Frame 0 of a new stack trace is this method. The message therefore ends with this
             ' class's name and ValidateEntry, and the result stays NG.

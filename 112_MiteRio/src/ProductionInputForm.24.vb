@@ -17,10 +17,10 @@ Partial Public Class ProductionInputForm
 
         Const THIS_PROCEDURE_NAME As String = "ZaikoCheckLot"
 
-        ' Returns 100 for below minimum or negative, 200 for over maximum, and ERR_OK otherwise.
-        ' It returns ERR_UNKNOWN when the calculation fails or an exception is caught, with the
+        ' Returns 100 for below minimum or negative, 200 for over maximum, and RTN_OK otherwise.
+        ' It returns RTN_ERR when the calculation fails or an exception is caught, with the
         ' reason in PO_ErrMsg.
-        ZaikoCheckLot = ERR_UNKNOWN
+        ZaikoCheckLot = RTN_ERR
         Try
             PO_ErrMsg = ""
             PI_SoukoCd = Trim(PI_SoukoCd)
@@ -32,15 +32,15 @@ Partial Public Class ProductionInputForm
             With Me
                 ' Entries are compared from index 1, so slot 0 is never matched. The key is
                 ' warehouse code, item code and lot number, and a key already listed returns
-                ' ERR_OK without recalculating. Each lot therefore raises at most one alert while
+                ' RTN_OK without recalculating. Each lot therefore raises at most one alert while
                 ' it stays in this list.
                 For i = 1 To m_ZaikoChecked_Lot.Length - 1
                     If m_ZaikoChecked_Lot(i).SOUKO_CD = PI_SoukoCd AndAlso m_ZaikoChecked_Lot(i).HIN_CD = PI_HinCd AndAlso m_ZaikoChecked_Lot(i).LOT_RENBAN = PI_LotRen Then
-                        Return ERR_OK
+                        Return RTN_OK
                     End If
                 Next
                 ' The key is stored before stock is calculated. A later call for the same key
-                ' returns ERR_OK even if this calculation failed or raised an alert.
+                ' returns RTN_OK even if this calculation failed or raised an alert.
                 i = m_ZaikoChecked_Lot.Length
                 ReDim Preserve m_ZaikoChecked_Lot(i)
                 With m_ZaikoChecked_Lot(i)
@@ -54,10 +54,10 @@ Partial Public Class ProductionInputForm
 
                 rtn = CalcGenZaikoLot(PI_SoukoCd, PI_HinCd, PI_LotRen, m_KjnDate.ZaikoKjnYmd, wkZai, PO_ErrMsg)
                 Select Case rtn
-                    Case ERR_UNKNOWN
+                    Case RTN_ERR
                         Exit Function
 
-                    Case ERR_OK
+                    Case RTN_OK
                         ' The stock-count setting decides whether weight or quantity is compared
                         ' against the limits.
                         Select Case gunyTANA_SUR_KBN
@@ -117,14 +117,14 @@ Partial Public Class ProductionInputForm
                                     Exit Function
                                 End If
                         End Select
-                    ' Any result from the calculation other than ERR_OK or ERR_UNKNOWN skips the
-                    ' limit checks and ends as ERR_OK.
+                    ' Any result from the calculation other than RTN_OK or RTN_ERR skips the
+                    ' limit checks and ends as RTN_OK.
                     Case Else
 
                 End Select
             End With
 
-            ZaikoCheckLot = ERR_OK
+            ZaikoCheckLot = RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -140,7 +140,7 @@ Partial Public Class ProductionInputForm
 
         Const THIS_PROCEDURE_NAME As String = "ZaikoCheck"
 
-        ZaikoCheck = ERR_UNKNOWN
+        ZaikoCheck = RTN_ERR
         Try
 
             PO_ErrMsg = ""
@@ -155,7 +155,7 @@ Partial Public Class ProductionInputForm
                 ' warehouse name is not part of the key.
                 For i = 1 To m_ZaikoChecked.Length - 1
                     If m_ZaikoChecked(i).SOUKO_CD = PI_SoukoCd AndAlso m_ZaikoChecked(i).HIN_CD = PI_HinCd Then
-                        Return ERR_OK
+                        Return RTN_OK
                     End If
                 Next
                 ' The key is recorded before the calculation, so a failed or alerting check is not
@@ -172,10 +172,10 @@ Partial Public Class ProductionInputForm
 
                 rtn = CalcGenZaiko(PI_SoukoCd, PI_HinCd, m_KjnDate.ZaikoKjnYmd, wkZai, PO_ErrMsg)
                 Select Case rtn
-                    Case ERR_UNKNOWN
+                    Case RTN_ERR
                         Exit Function
 
-                    Case ERR_OK
+                    Case RTN_OK
                         Select Case gunyTANA_SUR_KBN
                             Case FKDef.genmTanaSurKbn.Jur
 
@@ -233,13 +233,13 @@ Partial Public Class ProductionInputForm
                                     Exit Function
                                 End If
                         End Select
-                    ' Other calculation results fall through to ERR_OK without a limit check.
+                    ' Other calculation results fall through to RTN_OK without a limit check.
                     Case Else
 
                 End Select
             End With
 
-            ZaikoCheck = ERR_OK
+            ZaikoCheck = RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -252,7 +252,7 @@ Partial Public Class ProductionInputForm
 
         Const THIS_PROCEDURE_NAME As String = "UpdateBdList"
 
-        UpdateBdList = ERR_UNKNOWN
+        UpdateBdList = RTN_ERR
         Try
             PO_ErrMsg = ""
 
@@ -293,7 +293,7 @@ Partial Public Class ProductionInputForm
                 End If
             Next i
 
-            UpdateBdList = ERR_OK
+            UpdateBdList = RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -318,7 +318,7 @@ Partial Public Class ProductionInputForm
                     ' -150 and -100 are both treated as Warikomi rather than as errors.
                     Case -150, -100
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case ERR_OK
+                    Case RTN_OK
                         m_BgKousin.Result = bgKousinResult.Ok
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err
@@ -329,7 +329,7 @@ Partial Public Class ProductionInputForm
                 Select Case rtn
                     Case -150, -100
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case ERR_OK
+                    Case RTN_OK
                         m_BgKousin.Result = bgKousinResult.Ok
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err
@@ -342,7 +342,7 @@ Partial Public Class ProductionInputForm
                 Select Case rtn
                     Case -150, -100
                         m_BgKousin.Result = bgKousinResult.Warikomi
-                    Case ERR_OK
+                    Case RTN_OK
                         m_BgKousin.Result = bgKousinResult.Ok
                     Case Else
                         m_BgKousin.Result = bgKousinResult.Err
@@ -406,19 +406,19 @@ Partial Public Class ProductionInputForm
 
         Const THIS_PROCEDURE_NAME As String = "CheckHyojiPG"
 
-        CheckHyojiPG = ERR_UNKNOWN
+        CheckHyojiPG = RTN_ERR
 
         Try
             Dim hWnd As IntPtr = Nothing
 
             PO_ErrMsg = ""
             Do
-                ' ERR_OK means the target screen is not open. 15 means it is open and is brought
+                ' RTN_OK means the target screen is not open. 15 means it is open and is brought
                 ' to the front.
                 Select Case FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
-                    Case ERR_OK
+                    Case RTN_OK
 
-                        CheckHyojiPG = ERR_OK
+                        CheckHyojiPG = RTN_OK
                         Exit Function
                     Case 15
 
@@ -426,7 +426,7 @@ Partial Public Class ProductionInputForm
                             GoTo EXIT_PROC
                         End If
                         ' With no operation name the user is only told, and the result stays
-                        ' ERR_UNKNOWN.
+                        ' RTN_ERR.
                         If PI_SyoriNm = "" Then
                             MessageBox.Show(PI_TargetPgNm & "画面は表示中です。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                             GoTo EXIT_PROC
@@ -437,7 +437,7 @@ Partial Public Class ProductionInputForm
                 End Select
             Loop While (MessageBox.Show(PI_TargetPgNm & "画面は表示中です。" & PI_TargetPgNm & "画面を閉じてからOKボタンをクリックしてください。" & vbNewLine & PI_SyoriNm & "をしない場合は「キャンセル」をクリックしてください", C_GAMEN_NAME, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel) = False
 
-' Every jump here leaves the result at ERR_UNKNOWN.
+' Every jump here leaves the result at RTN_ERR.
 EXIT_PROC:
 
         Catch ex As Exception
@@ -589,9 +589,9 @@ EXIT_PROC:
             Try
                 ' A grid cell takes precedence over a control; -1 means no cell was requested.
                 If m_BgKousin.FocusRow <> -1 Then
-                    MyBase.HideEditor(False)
+                    HideEditor(False)
                     Spread.Focus()
-                    MyBase.ShowEditor(m_BgKousin.FocusRow, m_BgKousin.FocusCol, True, False)
+                    ShowEditor(m_BgKousin.FocusRow, m_BgKousin.FocusCol, True, False)
                 ElseIf m_BgKousin.FocusCtl IsNot Nothing Then
                     ' A disabled control is not focused, because focusing it would fail.
                     If m_BgKousin.FocusCtl.Enabled = True Then

@@ -302,7 +302,7 @@ Partial Public Class ProductionInputForm
                     e.Handled = True
                     intRtn = FK03JyuMei.ShowSansyo(Me, _
                                                    "", False, FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.Any, _
-                                                   FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.Any, _
+                                                   FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.CheckOff, _
                                                    "", typFK03JyuMeiSansyoRec, _
                                                    FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), _
                                                    "", False, False, "", 0)
@@ -424,7 +424,7 @@ Partial Public Class ProductionInputForm
                 e.Handled = True
                 intRtn = FK03JyuMei.ShowSansyo(Me, _
                                                "", False, FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.Any, _
-                                               FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.Any, _
+                                               FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.CheckOff, _
                                                "", typFK03JyuMeiSansyoRec, _
                                                FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), _
                                                txtKanseihinCd.Text.Trim(), True, True, "", 0)
@@ -522,7 +522,7 @@ Partial Public Class ProductionInputForm
                     e.Handled = True
                     '保持しておいた元々の商品コードをセット
                     FK02.gusrFK02_HinCdTop = strOldShncd
-                    If FK02.FK02_Search_Hin(txtKanseihinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, FK02.FK02Hinsyu.Seihin, FK02.FK02HinCategory_HB.Kumitate, "", 0, 0, 0, 0) = 0 Then
+                    If FK02.FK02_Search_Hin(txtKanseihinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, FK02.FK02Hin_TaisyoParam.KanseiHin, FK02.FK02Hin_TaisyoParam.KanseiHin, "", 0, 0, 0, 0) = 0 Then
                         With FK02.gusrFK02_Hin
                             txtKanseihinCd.Text = .HIN_CD.Trim()
                             txtKanseihinCd.Modified = False
@@ -542,7 +542,7 @@ Partial Public Class ProductionInputForm
                     If Trim(txtKanseihinCd.Text) = "" Then
                         '保持しておいた元々の商品コードをセット
                         FK02.gusrFK02_HinCdTop = strOldShncd
-                        If FK02.FK02_Search_Hin(txtKanseihinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, FK02.FK02Hinsyu.Seihin, FK02.FK02HinCategory_HB.Kumitate, "", 0, 0, 0, 0) = 0 Then
+                        If FK02.FK02_Search_Hin(txtKanseihinCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", "", m_sKnskInitJigyouCd, 0, FK02.FK02Hin_TaisyoParam.KanseiHin, FK02.FK02Hin_TaisyoParam.KanseiHin, "", 0, 0, 0, 0) = 0 Then
                             With FK02.gusrFK02_Hin
                                 txtKanseihinCd.Text = .HIN_CD.Trim()
                                 txtKanseihinCd.Modified = False
@@ -586,7 +586,7 @@ Partial Public Class ProductionInputForm
             ' The typed-code check filters only by product kind. It uses no business code and no
             ' category, unlike the F4 search, so it accepts codes the dialog would not list.
             If FK02.FK02_Search_Hin(txtKanseihinCd.Text, _
-                                    False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, FK02.FK02Hinsyu.Seihin, 0, "", 0, 0, 0, 0) = 0 Then
+                                    False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, FK02.FK02Hin_TaisyoParam.KanseiHin, 0, "", 0, 0, 0, 0) = 0 Then
                 With FK02.gusrFK02_Hin
                     txtKanseihinCd.Text = .HIN_CD.Trim()
                     lblKanseihinNm.Text = .HIN_NM.Trim() & " " & .HIN_NM2.Trim()

@@ -513,7 +513,7 @@ Partial Class BannerProductSearchForm
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 5
@@ -540,7 +540,7 @@ Partial Class BannerProductSearchForm
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 6
@@ -576,7 +576,7 @@ Partial Class BannerProductSearchForm
         Me.txtHinBnrCd6.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
-        Me.txtHinBnrCd6.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd6.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd6.TabIndex = 10
@@ -603,7 +603,7 @@ Partial Class BannerProductSearchForm
         Me.txtHinBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
-        Me.txtHinBnrCd5.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd5.TabIndex = 9
@@ -673,7 +673,7 @@ Partial Class BannerProductSearchForm
         Me.txtHinBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
-        Me.txtHinBnrCd4.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd4.TabIndex = 8
@@ -717,7 +717,7 @@ Partial Class BannerProductSearchForm
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 7
@@ -847,7 +847,7 @@ Partial Class BannerProductSearchForm
         Me.txtSirBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtSirBnrCd1.orgNeedValidCheck = True
         Me.txtSirBnrCd1.orgNeedZaikoYou = False
-        Me.txtSirBnrCd1.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtSirBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr1
         Me.txtSirBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtSirBnrCd1.TabIndex = 5
@@ -883,7 +883,7 @@ Partial Class BannerProductSearchForm
         Me.txtSirBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtSirBnrCd2.orgNeedValidCheck = True
         Me.txtSirBnrCd2.orgNeedZaikoYou = False
-        Me.txtSirBnrCd2.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtSirBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr2
         Me.txtSirBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtSirBnrCd2.TabIndex = 6
@@ -919,7 +919,7 @@ Partial Class BannerProductSearchForm
         Me.txtSirBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtSirBnrCd3.orgNeedValidCheck = True
         Me.txtSirBnrCd3.orgNeedZaikoYou = False
-        Me.txtSirBnrCd3.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtSirBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr3
         Me.txtSirBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtSirBnrCd3.TabIndex = 7
@@ -955,7 +955,7 @@ Partial Class BannerProductSearchForm
         Me.txtSirBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtSirBnrCd4.orgNeedValidCheck = True
         Me.txtSirBnrCd4.orgNeedZaikoYou = False
-        Me.txtSirBnrCd4.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtSirBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr4
         Me.txtSirBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtSirBnrCd4.TabIndex = 8
@@ -991,7 +991,7 @@ Partial Class BannerProductSearchForm
         Me.txtSirBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtSirBnrCd5.orgNeedValidCheck = True
         Me.txtSirBnrCd5.orgNeedZaikoYou = False
-        Me.txtSirBnrCd5.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtSirBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.SirskBnr5
         Me.txtSirBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtSirBnrCd5.TabIndex = 9
@@ -1191,7 +1191,7 @@ Partial Class BannerProductSearchForm
         Me.txtTokBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd1.orgNeedValidCheck = True
         Me.txtTokBnrCd1.orgNeedZaikoYou = False
-        Me.txtTokBnrCd1.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr1
         Me.txtTokBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd1.TabIndex = 5
@@ -1218,7 +1218,7 @@ Partial Class BannerProductSearchForm
         Me.txtTokBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd2.orgNeedValidCheck = True
         Me.txtTokBnrCd2.orgNeedZaikoYou = False
-        Me.txtTokBnrCd2.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr2
         Me.txtTokBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd2.TabIndex = 6
@@ -1254,7 +1254,7 @@ Partial Class BannerProductSearchForm
         Me.txtTokBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd4.orgNeedValidCheck = True
         Me.txtTokBnrCd4.orgNeedZaikoYou = False
-        Me.txtTokBnrCd4.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr4
         Me.txtTokBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd4.TabIndex = 8
@@ -1290,7 +1290,7 @@ Partial Class BannerProductSearchForm
         Me.txtTokBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd3.orgNeedValidCheck = True
         Me.txtTokBnrCd3.orgNeedZaikoYou = False
-        Me.txtTokBnrCd3.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr3
         Me.txtTokBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd3.TabIndex = 7
@@ -1326,7 +1326,7 @@ Partial Class BannerProductSearchForm
         Me.txtTokBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd5.orgNeedValidCheck = True
         Me.txtTokBnrCd5.orgNeedZaikoYou = False
-        Me.txtTokBnrCd5.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr5
         Me.txtTokBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd5.TabIndex = 9
@@ -1619,7 +1619,7 @@ Partial Class BannerProductSearchForm
         Me.txtTanCdTo.orgNeedKeyDownSansyo = True
         Me.txtTanCdTo.orgNeedValidCheck = True
         Me.txtTanCdTo.orgNeedZaikoYou = False
-        Me.txtTanCdTo.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTanCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCdTo.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCdTo.TabIndex = 7
@@ -1655,7 +1655,7 @@ Partial Class BannerProductSearchForm
         Me.txtTanCdFr.orgNeedKeyDownSansyo = True
         Me.txtTanCdFr.orgNeedValidCheck = True
         Me.txtTanCdFr.orgNeedZaikoYou = False
-        Me.txtTanCdFr.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTanCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCdFr.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCdFr.TabIndex = 6

@@ -92,11 +92,11 @@ Partial Public Class BannerProductSearchForm
                 'インクリメンタル検索渡し--------------------------------------------------------------END
             Else    '仕入
                 'インクリメンタル検索渡し--------------------------------------------------------------START
-                Dim instList As New List(Of PurchaseLookup.PurchaseRecord)
+                Dim instList As New List(Of FK03Sir.gtypFK03Sir)
                 Select Case e.KeyCode
                     Case Keys.F4, Keys.Space
                         e.Handled = True
-                        If PurchaseLookup.ShowSansyo(Me, instList, 3, 0, PurchaseLookup.genmFK03InitialCond_KeijoFl.Any, False, False, PurchaseLookup.genmFK03SirInitialCond_LogData.OutOfUse) = 0 Then
+                        If FK03Sir.ShowSansyo(Me, instList, 3, 0, FK03Sir.genmFK03InitialCond_KeijoFl.Any, False, False, FK03Sir.genmFK03SirInitialCond_LogData.OutOfUse) = 0 Then
                             sndr.Text = instList(0).DEN_NO
                         End If
                 End Select

@@ -843,12 +843,12 @@ Module SummaryQueries
         Dim strSql As String = ""
         Dim strKinCol As String
         ' Amounts are the tax-exclusive ZEIOFF unless Zeikomi is set. With tax included and the
-        ' Denpyo method, a header whose TAX_PROC_FL equals genmZeikomiKbn.Ikkatu uses B.KIN as
+        ' Denpyo method, a header whose TAX_PROC_FL equals genmTaxProcFl.SeiqSoto uses B.KIN as
         ' stored, and other headers add IKKATUZEI. Any other method adds the line tax ZEI.
         If m_joken.Zeikomi = True Then
             ' 請求時一括税出力法
             If m_joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
-                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmZeikomiKbn.Ikkatu) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
+                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmTaxProcFl.SeiqSoto) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
             Else
                 strKinCol = "(B.ZEIOFF + B.ZEI)"
             End If
@@ -886,12 +886,12 @@ Module SummaryQueries
             Case "受注残金額"
                 ' Remaining amount prorates the tax-exclusive line amount by the unshipped share.
                 ' Example: ZEIOFF 1000, SUR 10 and 4 shipped give 1000 × 6 / 10 = 600. Lines whose
-                ' SYUKKA_FL equals genmChakFlag.Mi give 0, and SUR 0 gives 0 before any division.
+                ' SYUKKA_FL equals genmSyukkaFl.Mi give 0, and SUR 0 gives 0 before any division.
                 ' SUMI must come from MakeSql_JoinTbl_UriSumi in the FROM.
-                strSql &= " (CASE WHEN B.SYUKKA_FL = " & CStr(genmChakFlag.Mi) & " THEN 0 ELSE (CASE WHEN B.SUR = 0 THEN 0 ELSE  (B.ZEIOFF * (B.SUR - IsNull(SUMI.SUR, 0)) / B.SUR) END) END) "
+                strSql &= " (CASE WHEN B.SYUKKA_FL = " & CStr(genmSyukkaFl.Mi) & " THEN 0 ELSE (CASE WHEN B.SUR = 0 THEN 0 ELSE  (B.ZEIOFF * (B.SUR - IsNull(SUMI.SUR, 0)) / B.SUR) END) END) "
             Case "受注残数量"
                 ' Remaining quantity is limited to the same codes as 受注数量 and is not prorated.
-                strSql &= " (CASE WHEN B.DENKU_CD IN ('410','420','430') THEN (CASE WHEN B.SYUKKA_FL = " & CStr(genmChakFlag.Mi) & " THEN 0 ELSE (B.SUR - IsNull(SUMI.SUR, 0)) END) ELSE 0 END) "
+                strSql &= " (CASE WHEN B.DENKU_CD IN ('410','420','430') THEN (CASE WHEN B.SYUKKA_FL = " & CStr(genmSyukkaFl.Mi) & " THEN 0 ELSE (B.SUR - IsNull(SUMI.SUR, 0)) END) ELSE 0 END) "
         End Select
 
         ' Rate and average fragments carry their own aliases, so appending OUTPUT_n to them would
@@ -913,7 +913,7 @@ Module SummaryQueries
         If m_joken.Zeikomi = True Then
             ' 請求時一括税出力法
             If m_joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
-                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmZeikomiKbn.Ikkatu) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
+                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmTaxProcFl.SeiqSoto) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
             Else
                 strKinCol = "(B.ZEIOFF + B.ZEI)"
             End If
@@ -941,14 +941,14 @@ Module SummaryQueries
             Case "返品数量"
                 strSql &= " (CASE WHEN B.DENKU_CD IN ('511','521','531') THEN B.SUR ELSE 0 END) "
             Case "純売上数量", "純売上数量累計"
-                ' Net quantity counts each line whose DN.ZAIK_FUGO differs from genmZaiFugo.None,
+                ' Net quantity counts each line whose DN.ZAIK_FUGO differs from genmKasanFugo.Nasi,
                 ' so DN must be in the caller's FROM.
-                strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmZaiFugo.None) & " THEN B.SUR ELSE 0 END) "
+                strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmKasanFugo.Nasi) & " THEN B.SUR ELSE 0 END) "
             Case "平均売上単価"
                 If m_joken.ArariRituNm = "" Then
-                    strSql &= " B.ZEIOFF AS TARGET_KIN, (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmZaiFugo.None) & " THEN B.SUR ELSE 0 END) AS SUR "
+                    strSql &= " B.ZEIOFF AS TARGET_KIN, (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmKasanFugo.Nasi) & " THEN B.SUR ELSE 0 END) AS SUR "
                 Else
-                    strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmZaiFugo.None) & " THEN B.SUR ELSE 0 END) AS SUR  "
+                    strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmKasanFugo.Nasi) & " THEN B.SUR ELSE 0 END) AS SUR  "
                 End If
         End Select
 
@@ -972,7 +972,7 @@ Module SummaryQueries
         If m_joken.Zeikomi = True Then
             ' 請求時一括税出力法
             If m_joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
-                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmZeikomiKbn.Ikkatu) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
+                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmTaxProcFl.SeiqSoto) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
             Else
                 strKinCol = "(B.ZEIOFF + B.ZEI)"
             End If
@@ -999,9 +999,9 @@ Module SummaryQueries
                     strSql &= " (CASE WHEN B.DENKU_CD IN ( '010','020','030') THEN B.SUR  ELSE 0 END) AS SUR "
                 End If
             Case "発注残金額"
-                strSql &= " (CASE WHEN B.NYUUKA_FL = " & CStr(genmChakFlag.Mi) & " THEN 0 ELSE (CASE WHEN B.SUR = 0 THEN 0 ELSE  (B.ZEIOFF * (B.SUR - IsNull(SUMI.SUR, 0)) / B.SUR) END) END) "
+                strSql &= " (CASE WHEN B.NYUUKA_FL = " & CStr(genmSyukkaFl.Mi) & " THEN 0 ELSE (CASE WHEN B.SUR = 0 THEN 0 ELSE  (B.ZEIOFF * (B.SUR - IsNull(SUMI.SUR, 0)) / B.SUR) END) END) "
             Case "発注残数量"
-                strSql &= " (CASE WHEN B.DENKU_CD IN ('010','020','030') THEN (CASE WHEN B.NYUUKA_FL = " & CStr(genmChakFlag.Mi) & " THEN 0 ELSE (B.SUR - IsNull(SUMI.SUR, 0)) END) ELSE 0 END) "
+                strSql &= " (CASE WHEN B.DENKU_CD IN ('010','020','030') THEN (CASE WHEN B.NYUUKA_FL = " & CStr(genmSyukkaFl.Mi) & " THEN 0 ELSE (B.SUR - IsNull(SUMI.SUR, 0)) END) ELSE 0 END) "
         End Select
 
         If PI_OutputNm <> "平均発注単価" Then
@@ -1021,7 +1021,7 @@ Module SummaryQueries
         If m_joken.Zeikomi = True Then
             ' 請求時一括税出力法
             If m_joken.ZeiSyutuHou = genmZeiSansyutu.Denpyo Then
-                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmZeikomiKbn.Ikkatu) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
+                strKinCol = "(CASE H.TAX_PROC_FL WHEN " & CStr(genmTaxProcFl.SeiqSoto) & " THEN B.KIN ELSE (B.ZEIOFF + B.IKKATUZEI) END)"
             Else
                 strKinCol = "(B.ZEIOFF + B.ZEI)"
             End If
@@ -1049,12 +1049,12 @@ Module SummaryQueries
             Case "返品数量"
                 strSql &= " (CASE WHEN B.DENKU_CD IN ('111','121','131') THEN B.SUR ELSE 0 END) "
             Case "純仕入数量", "純仕入数量累計"
-                strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmZaiFugo.None) & " THEN B.SUR ELSE 0 END) "
+                strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmKasanFugo.Nasi) & " THEN B.SUR ELSE 0 END) "
             Case "平均仕入単価"
                 If m_joken.ArariRituNm = "" Then
-                    strSql &= " B.ZEIOFF AS TARGET_KIN, (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmZaiFugo.None) & " THEN B.SUR ELSE 0 END) AS SUR "
+                    strSql &= " B.ZEIOFF AS TARGET_KIN, (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmKasanFugo.Nasi) & " THEN B.SUR ELSE 0 END) AS SUR "
                 Else
-                    strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmZaiFugo.None) & " THEN B.SUR ELSE 0 END) AS SUR "
+                    strSql &= " (CASE WHEN DN.ZAIK_FUGO <> " & CStr(genmKasanFugo.Nasi) & " THEN B.SUR ELSE 0 END) AS SUR "
                 End If
         End Select
 
@@ -1286,9 +1286,9 @@ Module SummaryQueries
         strSql.AppendLine("  B.JDATA_NO = RI.JDATA_NO AND B.JMEI_SEQ = RI.JMEI_SEQ AND ")
         strSql.AppendLine("  RI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" WHERE ")
-        ' Lines whose SYUKKA_FL equals genmChakFlag.Mi are dropped; the remaining columns already
+        ' Lines whose SYUKKA_FL equals genmSyukkaFl.Mi are dropped; the remaining columns already
         ' return 0 for them.
-        strSql.AppendLine("  B.SYUKKA_FL <> " & CStr(genmChakFlag.Mi) & " AND ")
+        strSql.AppendLine("  B.SYUKKA_FL <> " & CStr(genmSyukkaFl.Mi) & " AND ")
         strSql.AppendLine("  B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" GROUP BY B.JDATA_NO, B.JMEI_SEQ ")
         strSql.AppendLine(") AS SUMI ON ")
@@ -1312,7 +1312,7 @@ Module SummaryQueries
         strSql.AppendLine("  B.HDATA_NO = RI.HDATA_NO AND B.HMEI_SEQ = RI.HMEI_SEQ AND ")
         strSql.AppendLine("  RI.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" WHERE ")
-        strSql.AppendLine("  B.NYUUKA_FL <> " & CStr(genmChakFlag.Mi) & " AND ")
+        strSql.AppendLine("  B.NYUUKA_FL <> " & CStr(genmSyukkaFl.Mi) & " AND ")
         strSql.AppendLine("  B.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
         strSql.AppendLine(" GROUP BY B.HDATA_NO, B.HMEI_SEQ ")
         strSql.AppendLine(") AS SUMI ON ")

@@ -192,7 +192,7 @@ Partial Public Class TotalSummaryForm
                             nowSyuCd = nowSyuCd & CStr(wdr("SYUKEI_CD" & n + 1)).Trim & "　"
                         Next
 
-                        If m_joken.SyukeiCdFmt(j) = G_GAMEN Then
+                        If m_joken.SyukeiCdFmt(j) = enmCdFormat.Normal Then
                             If m_joken.CodeOn(j) Then
 
                                 If preSyuCd.Trim <> nowSyuCd.Trim Then
@@ -211,7 +211,7 @@ Partial Public Class TotalSummaryForm
                             End If
                         Else
                             If preSyuCd.Trim <> nowSyuCd.Trim Then
-                                ' This column is written untrimmed, unlike the G_GAMEN branch.
+                                ' This column is written untrimmed, unlike the enmCdFormat.Normal branch.
                                 sheet.Cells(iExcelRow, iExcelCol).Value = CStr(wdr("SYUKEI_CD" & j + 1))
                             Else
                                 sheet.Cells(iExcelRow, iExcelCol).Value = ""
@@ -359,7 +359,7 @@ Partial Public Class TotalSummaryForm
 
             For i As Integer = 0 To 3
                 If m_joken.SyukeiCdStr(i).Trim <> "" Then
-                    If m_joken.SyukeiCdFmt(i) = G_GAMEN Then
+                    If m_joken.SyukeiCdFmt(i) = enmCdFormat.Normal Then
                         If m_joken.CodeOn(i) Then
 
                             ' Cell C3 carries the template's header style and is copied to each
@@ -531,7 +531,7 @@ Partial Public Class TotalSummaryForm
                     ' empty cells so the columns stay aligned.
                     If j = 0 Then
                         '集計項目①の出力
-                        If m_joken.SyukeiCdFmt(0) = G_GAMEN Then
+                        If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
                             If m_joken.CodeOn(0) Then
                                 sheet.Cells(iExcelRow, iExcelCol).Value = syu1_Cd
 
@@ -547,7 +547,7 @@ Partial Public Class TotalSummaryForm
                             iExcelCol = iExcelCol + 1
                         End If
                     Else
-                        If m_joken.SyukeiCdFmt(0) = G_GAMEN Then
+                        If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
                             If m_joken.CodeOn(0) Then
                                 sheet.Cells(iExcelRow, iExcelCol).Value = ""
 
@@ -601,7 +601,7 @@ Partial Public Class TotalSummaryForm
 
                 iExcelCol = 2
                 '集計項目１の出力(総合計行のため、白紙出力)
-                If m_joken.SyukeiCdFmt(0) = G_GAMEN Then
+                If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
                     If m_joken.CodeOn(0) Then
                         sheet.Cells(iExcelRow, iExcelCol).Value = ""
 

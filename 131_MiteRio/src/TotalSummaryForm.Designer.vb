@@ -471,7 +471,7 @@ Partial Class TotalSummaryForm
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
-        Me.txtHinCdTo.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdTo.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdTo.TabIndex = 41
@@ -517,7 +517,7 @@ Partial Class TotalSummaryForm
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
-        Me.txtHinCdFr.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdFr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdFr.TabIndex = 40
@@ -562,7 +562,7 @@ Partial Class TotalSummaryForm
         Me.txtTokskCdTo.orgNeedKeyDownSansyo = True
         Me.txtTokskCdTo.orgNeedValidCheck = True
         Me.txtTokskCdTo.orgNeedZaikoYou = False
-        Me.txtTokskCdTo.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokskCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCdTo.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCdTo.TabIndex = 39
@@ -608,7 +608,7 @@ Partial Class TotalSummaryForm
         Me.txtTokskCdFr.orgNeedKeyDownSansyo = True
         Me.txtTokskCdFr.orgNeedValidCheck = True
         Me.txtTokskCdFr.orgNeedZaikoYou = False
-        Me.txtTokskCdFr.orgSiyoFlg = UsageCodes.UsageKind.SiyoAll
+        Me.txtTokskCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCdFr.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCdFr.TabIndex = 38

@@ -467,7 +467,7 @@ Partial Public Class FRM_M42_001
             MessageBox.Show("支払先コードを指定してください", "仕入先登録", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
-        Dim frmFK17 As New FRM_FK17(False, txtSihskCd.Text, True)
+        Dim frmFK17 As New CollectionScheduleForm(False, txtSihskCd.Text, True)
         frmFK17.ShowDialog(Me)
         ' ShowDialog does not dispose a form on close, so it is disposed here.
         frmFK17.Dispose()

@@ -1,0 +1,264 @@
+Option Explicit On
+Option Strict On
+
+Imports GrapeCity.Win.Editors
+
+' ヘッダ部コード欄のキー／検証イベント（NrmCtrl_DropDownOpening・txtNrmCtrl_KeyPress・txtDenNo_KeyDown から呼ばれる）
+Partial Public Class FRM_D33_001
+
+    ''' <summary>伝票No Validating：修正・削除モードで入力された伝票Noの輸出入経費伝票を読み込む</summary>
+    Private Sub txtDenNo_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) _
+        Handles txtDenNo.Validating
+        Dim lstHead As New List(Of CLS_D31_Sir.gtypSirHd)
+        Dim strErrMsg As String = ""
+
+        If Not txtDenNo.Modified Then Exit Sub
+        If m_Mode <> MyMode.Edit_1 AndAlso m_Mode <> MyMode.Delete_1 Then Exit Sub
+        If Trim(txtDenNo.Text) = "" Then Exit Sub
+
+        With m_clsSir.m_Joken
+            .Initialize()
+            .DenNo_Fr = Trim(txtDenNo.Text)
+            .DenNo_To = Trim(txtDenNo.Text)
+            '■仕入伝票区分フラグ（前伝票・後伝票と同じ）
+            .SirDenTypeFl = 1
+            .OrderBy = "SH.DEN_YMD DESC, SH.DATA_NO DESC"
+        End With
+
+        If m_clsSir.GetDenpyoLst(lstHead, strErrMsg, True) = 0 Then
+            Dim intRow As Integer = 0
+            If lstHead.Count > 1 Then
+                ShowSansyoForDenNo(lstHead, intRow)
+            End If
+            With lstHead(intRow)
+                txtDenNo.Text = CStr(.DEN_NO)
+                txtSirskCd.Text = .SIRSK_CD
+                txtSirskCd.Modified = False
+                txtSirskNm1.Text = .SIRSK_NM1
+                txtSirskNm2.Text = .SIRSK_NM2
+                If .SIR_DEN_TYPE_FL = FKDef.genmSirDenTypeFl.ImportCost Then
+                    radHaifu_Sir.Checked = True
+                Else
+                    radHaifu_Uri.Checked = True
+                End If
+            End With
+            With m_Target
+                .DATA_NO = lstHead(intRow).DATA_NO
+                .GENKAKE_FL = lstHead(intRow).GENKAKE_FL
+                .MEMO = lstHead(intRow).MEMO
+                .SIR_DATA_NO = lstHead(intRow).SIR_DATA_NO
+                .URI_DATA_NO = lstHead(intRow).URI_DATA_NO
+            End With
+        Else
+            ' 該当なし（またはエラー）：番号を消し、呼び出し元が参照画面を開く
+            If strErrMsg <> "" Then
+                MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+            txtDenNo.Text = ""
+            m_Target.Initialize()
+        End If
+        txtDenNo.Modified = False
+    End Sub
+
+    ''' <summary>仕入先コード KeyDown：Enter＝確定（新規時は次段階へ）、Space/F4＝仕入先検索、F3＝仕入先登録</summary>
+    Private Sub txtSirskCd_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSirskCd.KeyDown
+        Dim sSirskCd As String = txtSirskCd.Text
+
+        Select Case e.KeyCode
+            Case Keys.Enter
+                If m_Mode = MyMode.Add_1 AndAlso Not txtSirskCd.ReadOnly Then
+                    e.Handled = True
+                    ' 入力されたコードを引く。無ければ検索画面
+                    If Trim(txtSirskCd.Text) = "" OrElse Not SetSirskFromCode(Trim(txtSirskCd.Text)) Then
+                        FK02.gusrFK02_SirskCdTop = sSirskCd
+                        If FK02.FK02_Search_Sirsk(txtSirskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = 0 Then
+                            SetSirskFromCode(FK02.gusrFK02_Sirsk.SIRSK_CD)
+                        End If
+                    End If
+                    If Trim(txtSirskCd.Text) <> "" Then
+                        SubModeAdd_2()
+                    End If
+                End If
+                If Not e.Handled Then
+                    e.Handled = True
+                    SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+                End If
+
+            Case Keys.F3
+                'マスタメンテナンス起動
+                If FK01_Kengen_CanUse(m_nKyokaKbn_SirMst) Then
+                    e.Handled = True
+                    KickMstExe_NoWait("仕入先登録", C_SIRMST_PGID, C_SIRMST_EXENAME, txtSirskCd.Text.Trim)
+                End If
+
+            Case Keys.Space, Keys.F4
+                If Not txtSirskCd.ReadOnly Then
+                    e.Handled = True
+                    FK02.gusrFK02_SirskCdTop = sSirskCd
+                    If FK02.FK02_Search_Sirsk(txtSirskCd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = 0 Then
+                        SetSirskFromCode(FK02.gusrFK02_Sirsk.SIRSK_CD)
+                    End If
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>仕入先を読み込み、コード・名称を表示する。見つかれば True</summary>
+    Private Function SetSirskFromCode(ByVal PI_SirskCd As String) As Boolean
+        If GetSirskStruct(PI_SirskCd, "", MstDef.defFindSiyoKbn.SiyoOn) <> 0 Then Return False
+        With m_Sirsk
+            txtSirskCd.Text = .CD.Trim
+            txtSirskCd.Modified = False
+            txtSirskNm1.Text = .NM1.Trim
+            txtSirskNm2.Text = .NM2.Trim
+        End With
+        Return True
+    End Function
+
+    ''' <summary>担当者コード KeyDown：Space/F4＝担当者検索、Enter＝次項目</summary>
+    Private Sub txtTanCd_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtTanCd.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Space, Keys.F4
+                If txtTanCd.ReadOnly Then Exit Sub
+                e.Handled = True
+                If FK02.FK02_Search_Tanto(txtTanCd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then Exit Sub
+                If txtTanCd.Text <> FK02.gusrFK02_Tanto.TAN_CD Then
+                    ChangeKosinBtnStateToCanUse()
+                End If
+                m_Tanto = FK02.gusrFK02_Tanto
+                With m_Tanto
+                    txtTanCd.Text = .TAN_CD
+                    txtTanCd.Modified = False
+                    lblTanRm.Text = .TAN_RM
+                    lblJigyouRm.Text = .JIGYOU_RM
+                End With
+
+            Case Keys.Enter
+                e.Handled = True
+                ' 入力されたコードを引く（無ければ消す）
+                If txtTanCd.Modified AndAlso Not txtTanCd.ReadOnly Then
+                    If Trim(txtTanCd.Text) <> "" AndAlso FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "") = 0 Then
+                        m_Tanto = FK02.gusrFK02_Tanto
+                    Else
+                        m_Tanto.Initialize()
+                    End If
+                    With m_Tanto
+                        txtTanCd.Text = .TAN_CD
+                        lblTanRm.Text = .TAN_RM
+                        lblJigyouRm.Text = .JIGYOU_RM
+                    End With
+                    txtTanCd.Modified = False
+                End If
+                SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+        End Select
+    End Sub
+
+    ''' <summary>摘要コード KeyDown：Space/F4＝摘要検索、Enter＝次項目</summary>
+    Private Sub txtTekiCd_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtTekiCd.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Space, Keys.F4
+                If txtTekiCd.ReadOnly Then Exit Sub
+                e.Handled = True
+                If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, True) <> 0 Then Exit Sub
+                If txtTekiCd.Text <> FK02.gusrFK02_Tekiyou.TEKI_CD Then
+                    ChangeKosinBtnStateToCanUse()
+                End If
+                With FK02.gusrFK02_Tekiyou
+                    txtTekiCd.Text = .TEKI_CD
+                    txtTekiCd.Modified = False
+                    txtTekiNm1.Text = .TEKI_NM1
+                    txtTekiNm2.Text = .TEKI_NM2
+                End With
+
+            Case Keys.Enter
+                e.Handled = True
+                ' 入力されたコードを引く（名称は見つかった時だけ置き換える）
+                If txtTekiCd.Modified AndAlso Not txtTekiCd.ReadOnly AndAlso Trim(txtTekiCd.Text) <> "" Then
+                    If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, False) = 0 Then
+                        With FK02.gusrFK02_Tekiyou
+                            txtTekiCd.Text = .TEKI_CD
+                            txtTekiNm1.Text = .TEKI_NM1
+                            txtTekiNm2.Text = .TEKI_NM2
+                        End With
+                    End If
+                    txtTekiCd.Modified = False
+                End If
+                SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+        End Select
+    End Sub
+
+    ''' <summary>配賦先伝票No KeyDown：Space/F4＝配賦先（仕入／売上）伝票検索、Enter＝番号で配賦先伝票を引く</summary>
+    Private Sub txtSirDenNo_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtSirDenNo.KeyDown
+        Select Case e.KeyCode
+            Case Keys.Space, Keys.F4
+                If txtSirDenNo.ReadOnly Then Exit Sub
+                e.Handled = True
+                If radHaifu_Sir.Checked Then
+                    Dim lstSir As New List(Of FK03Sir.gtypFK03Sir)
+                    FK03Sir.EndSansyo()
+                    If FK03Sir.ShowSansyo(Me, lstSir, FK03Sir.genmFK03SirDenTypeBit.Normal Or FK03Sir.genmFK03SirDenTypeBit.Lock) = 0 AndAlso lstSir.Count > 0 Then
+                        txtSirDenNo.Text = CStr(lstSir(0).DEN_NO)
+                        txtSirDenNo.Modified = False
+                        m_Target.SIR_DATA_NO = lstSir(0).DATA_NO
+                        SubSirDenNoChanged()
+                    End If
+                Else
+                    Dim lstUri As New List(Of FK03Uri.gtypFK03Uri)
+                    FK03Uri.EndSansyo()
+                    If FK03Uri.ShowSansyo(Me, lstUri) = 0 AndAlso lstUri.Count > 0 Then
+                        txtSirDenNo.Text = CStr(lstUri(0).DEN_NO)
+                        txtSirDenNo.Modified = False
+                        m_Target.URI_DATA_NO = lstUri(0).DATA_NO
+                        SubUriDenNoChanged()
+                    End If
+                End If
+                FK01_FncToTopGamen(Me.Handle, "")
+
+            Case Keys.Enter
+                e.Handled = True
+                If txtSirDenNo.Modified AndAlso Not txtSirDenNo.ReadOnly Then
+                    Dim strErrMsg As String = ""
+                    Dim sDenNo As String = Trim(txtSirDenNo.Text)
+                    If radHaifu_Sir.Checked Then
+                        Dim lstSir As New List(Of CLS_D31_Sir.gtypSirHd)
+                        m_Target.SIR_DATA_NO = 0
+                        If sDenNo <> "" Then
+                            With m_clsSir.m_Joken
+                                .Initialize()
+                                .DenNo_Fr = sDenNo
+                                .DenNo_To = sDenNo
+                                .OrderBy = "SH.DEN_YMD DESC, SH.DATA_NO DESC"
+                            End With
+                            If m_clsSir.GetDenpyoLst(lstSir, strErrMsg, True) = 0 Then
+                                Dim intRow As Integer = 0
+                                If lstSir.Count > 1 Then ShowSansyoForDenNo(lstSir, intRow)
+                                m_Target.SIR_DATA_NO = lstSir(intRow).DATA_NO
+                            End If
+                        End If
+                        SubSirDenNoChanged()
+                    Else
+                        Dim lstUri As New List(Of CLS_D11_Uri.gtypUriHd)
+                        m_Target.URI_DATA_NO = 0
+                        If sDenNo <> "" Then
+                            With m_clsUri.m_Joken
+                                .Initialize()
+                                .DenNo_Fr = sDenNo
+                                .DenNo_To = sDenNo
+                            End With
+                            If m_clsUri.GetDenpyoLst(lstUri, strErrMsg, True) = 0 Then
+                                Dim intRow As Integer = 0
+                                If lstUri.Count > 1 Then ShowSansyoForDenNo_Uri(lstUri, intRow)
+                                m_Target.URI_DATA_NO = lstUri(intRow).DATA_NO
+                            End If
+                        End If
+                        SubUriDenNoChanged()
+                    End If
+                    If strErrMsg <> "" Then
+                        MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    End If
+                    txtSirDenNo.Modified = False
+                End If
+                SetFocusToNextControl(Me, DirectCast(sender, Control), Not e.Shift, DirectCast(sender, Control).TabStop, True)
+        End Select
+    End Sub
+
+End Class
