@@ -17,7 +17,7 @@ Partial Public Class FRM_DR21_001
             FK01.FK01_WriteOpeLog("終了", "")
 
             '参照終了
-            Call HtuLookup.EndSansyo()
+            Call FK03Htu.EndSansyo()
 
             '位置、サイズを保存
             Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", Me.WindowState)
@@ -101,7 +101,7 @@ Partial Public Class FRM_DR21_001
 
     Private Sub txtHtuNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtHtuNo.KeyDown
 
-        Dim alsHtuData As New List(Of HtuLookup.HtuRecord)     '複数行返します
+        Dim alsHtuData As New List(Of FK03Htu.HtuRecord)     '複数行返します
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -118,7 +118,7 @@ Partial Public Class FRM_DR21_001
                     Dim nReturn As Integer
                     ' Only on RTN_OK is alsHtuData read, and then only its first row; an OK result
                     ' is taken to carry at least one row.
-                    nReturn = HtuLookup.ShowSansyo(Me, alsHtuData, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.Include)
+                    nReturn = FK03Htu.ShowSansyo(Me, alsHtuData, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.Include)
                     Call FK01.FK01_FncToTopGamen(Me.Handle, "")         '★★ 念のため 発注現品を最前面に
 
                     If nReturn = FK01.RTN_OK Then
@@ -162,7 +162,7 @@ Partial Public Class FRM_DR21_001
                 Dim nReturn As Integer
                 ' This is the same search call as the Enter path; keep the arguments of both calls
                 ' in step so both routes find the same orders.
-                nReturn = HtuLookup.ShowSansyo(Me, alsHtuData, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.Include)
+                nReturn = FK03Htu.ShowSansyo(Me, alsHtuData, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.Include)
                 Call FK01.FK01_FncToTopGamen(Me.Handle, "")         '★★ 念のため 発注現品を最前面に
 
                 If nReturn = FK01.RTN_OK Then
@@ -198,7 +198,7 @@ Partial Public Class FRM_DR21_001
 
         Dim sMsg As String = ""
         Dim nReturn As Integer
-        Dim alsDenpyoNos As New List(Of HtuLookup.HtuRecord)     '複数行返します
+        Dim alsDenpyoNos As New List(Of FK03Htu.HtuRecord)     '複数行返します
 
         ' Lookup runs only when the user changed the text. Every place that sets Text in code
         ' resets Modified, so leaving the box does not query again.
@@ -206,7 +206,7 @@ Partial Public Class FRM_DR21_001
 
             If txtHtuNo.Text <> "" Then
                 '1レコードだけのSQLコマンドを作成
-                nReturn = HtuLookup.GetDenpyoLstWithLog(txtHtuNo.Text, alsDenpyoNos, sMsg)
+                nReturn = FK03Htu.GetDenpyoLstWithLog(txtHtuNo.Text, alsDenpyoNos, sMsg)
                 If nReturn = FK01.RTN_OK Then
                     '該当データあり
                     Dim nSelectedIdx As Integer = 0

@@ -200,7 +200,7 @@ Partial Public Class FRM_DR21_001
     ''' <summary>
     ''' 発注参照画面を表示する。
     ''' </summary>
-    Private Function ShowSansyoForHtuNo(PI_DataLst As List(Of HtuLookup.HtuRecord), ByRef PO_SelIdx As Integer) As Integer
+    Private Function ShowSansyoForHtuNo(PI_DataLst As List(Of FK03Htu.HtuRecord), ByRef PO_SelIdx As Integer) As Integer
 
         Dim RtnCode As Integer = -255
         Dim sErrMsg As String = ""

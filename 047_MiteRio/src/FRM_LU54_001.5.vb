@@ -504,15 +504,15 @@ Partial Public Class FRM_LU54_001
                             End If
                     End Select
                 Case radHtu.Checked
-                    Dim listTyp As New List(Of HtuLookup.HtuRecord)
+                    Dim listTyp As New List(Of FK03Htu.HtuRecord)
                     Select Case e.KeyCode
                         Case Keys.Space, Keys.F4
                             '参照に表示時は、KeyDownキャンセル
                             e.Handled = True
 
-                            HtuLookup.EndSansyo()
+                            FK03Htu.EndSansyo()
 
-                            If HtuLookup.ShowSansyo(Me, listTyp, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse) = 0 Then
+                            If FK03Htu.ShowSansyo(Me, listTyp, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse) = 0 Then
                                 ctlSender.Text = listTyp.Item(0).HTU_NO
                             End If
                     End Select

@@ -407,7 +407,7 @@ PROC_EXIT:
                     ' Marks the key handled so a Space press opens the lookup without typing a
                     ' space into the field.
                     e.Handled = True                                    'After I/F でSpaceが入力される対応
-                    w_cnt = HtuLookup.ShowSansyo(Me, wtypHTUInfo, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse)
+                    w_cnt = FK03Htu.ShowSansyo(Me, wtypHTUInfo, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse)
                     ' A result of 0 means a row was chosen, and the first returned row fills the
                     ' field. Any other result leaves the field unchanged.
                     If (w_cnt = 0) Then

@@ -336,7 +336,7 @@ Partial Public Class PurchaseDetailForm2
         Dim SLErrMsg As String = ""
         Dim ctlTextBox As Ctl_GcColorText
         Dim intRtn As Integer
-        Dim lstItems As List(Of HtuLookup.HtuRecord)
+        Dim lstItems As List(Of FK03Htu.HtuRecord)
 
         Try
             ctlTextBox = DirectCast(sender, Ctl_GcColorText)
@@ -345,17 +345,17 @@ Partial Public Class PurchaseDetailForm2
                 Exit Sub
             End If
 
-            lstItems = New List(Of HtuLookup.HtuRecord)
+            lstItems = New List(Of FK03Htu.HtuRecord)
             Select Case e.KeyCode
                 Case System.Windows.Forms.Keys.Space, System.Windows.Forms.Keys.F4
                     e.Handled = True
 
-                    intRtn = HtuLookup.ShowSansyo(Me,
+                    intRtn = FK03Htu.ShowSansyo(Me,
                                                 lstItems,
-                                                HtuLookup.genmFK03InitialCond_NyuukaFl.Any,
+                                                FK03Htu.genmFK03InitialCond_NyuukaFl.Any,
                                                 False,
                                                 False,
-                                                HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse)
+                                                FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse)
 
                     If intRtn = 0 Then
                         ctlTextBox.Text = lstItems(0).HTU_NO

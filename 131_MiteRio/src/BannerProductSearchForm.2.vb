@@ -12,12 +12,12 @@ Partial Public Class BannerProductSearchForm
 
             If sndr.ReadOnly = True Then Exit Sub
 
-            Dim instList As New List(Of HtuLookup.HtuRecord)
+            Dim instList As New List(Of FK03Htu.HtuRecord)
             Select Case e.KeyCode
                 Case Keys.F4, Keys.Space
                     ' Marks the key as handled so Space is not also typed into the box.
                     e.Handled = True
-                    If HtuLookup.ShowSansyo(Me, instList, HtuLookup.genmFK03InitialCond_NyuukaFl.Any, False, False, HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse) = 0 Then
+                    If FK03Htu.ShowSansyo(Me, instList, FK03Htu.genmFK03InitialCond_NyuukaFl.Any, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse) = 0 Then
                         sndr.Text = instList(0).HTU_NO
                     End If
             End Select

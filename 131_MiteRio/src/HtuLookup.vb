@@ -4,7 +4,7 @@ Imports System.Text
 ''' Module-level state keeps one purchase-order search dialog alive between calls. It also builds
 ''' the search SQL from m_JokenFk03Htu and maps result rows into HtuRecord values.
 ''' </summary>
-Public Module HtuLookup
+Public Module FK03Htu
     '---------------------------------------------------------------------------
     ' 定数
     '---------------------------------------------------------------------------

@@ -36,7 +36,7 @@ Partial Public Class SlipSearchForm
     'メッセージ用(BackGround Workerから設定される)
     Private m_sBgErrMsg As String = ""
 
-    Public Sub New(ByVal PI_InitialCond As WarehouseSlipLookup.gtypFK03NskInitialCond)
+    Public Sub New(ByVal PI_InitialCond As FK03Nsk.gtypFK03NskInitialCond)
         ' この呼び出しは、Windows フォーム デザイナで必要です。
         InitializeComponent()
 
@@ -98,10 +98,10 @@ Partial Public Class SlipSearchForm
                 .DataAutoSizeColumns = False
 
                 'カラム数設定
-                .ColumnCount = WarehouseSlipLookup.colIdx_FK03Nsk.D41_SYUSOUKO_CD + 1
+                .ColumnCount = FK03Nsk.colIdx_FK03Nsk.D41_SYUSOUKO_CD + 1
                 '列ごとにDataFieldを設定
-                For i As Integer = 0 To WarehouseSlipLookup.colIdx_FK03Nsk.D41_SYUSOUKO_CD
-                    .Columns(i).DataField = CType(i, WarehouseSlipLookup.colIdx_FK03Nsk).ToString
+                For i As Integer = 0 To FK03Nsk.colIdx_FK03Nsk.D41_SYUSOUKO_CD
+                    .Columns(i).DataField = CType(i, FK03Nsk.colIdx_FK03Nsk).ToString
                 Next
                 ' The grid stays empty until a search runs.
                 .DataSource = Nothing
@@ -147,7 +147,7 @@ Partial Public Class SlipSearchForm
 
             ' When log data is not permitted, both the include/exclude choice and the log column
             ' are hidden.
-            If m_InitialCond.Default_LogData = WarehouseSlipLookup.genmFK03NskInitialCond_LogData.OutOfUse Then
+            If m_InitialCond.Default_LogData = FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse Then
                 'ログデータ選択
                 lblLogData_Title.Visible = False
                 With pnlLogData
@@ -157,7 +157,7 @@ Partial Public Class SlipSearchForm
                 End With
 
                 'ログデータ表示列を非表示
-                spd1_Main.Columns(WarehouseSlipLookup.colIdx_FK03Nsk.LOG_FL).Visible = False
+                spd1_Main.Columns(FK03Nsk.colIdx_FK03Nsk.LOG_FL).Visible = False
             Else
                 'ログデータ選択
                 lblLogData_Title.Visible = True
@@ -168,7 +168,7 @@ Partial Public Class SlipSearchForm
                 End With
 
                 'ログデータ表示列を表示
-                spd1_Main.Columns(WarehouseSlipLookup.colIdx_FK03Nsk.LOG_FL).Visible = True
+                spd1_Main.Columns(FK03Nsk.colIdx_FK03Nsk.LOG_FL).Visible = True
             End If
 
             If m_InitialCond.CanMultiSelect = True Then

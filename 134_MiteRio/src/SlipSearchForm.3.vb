@@ -73,7 +73,7 @@ Partial Public Class SlipSearchForm
     Private Sub FRM_FK03_NSK_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
             Case CloseReason.UserClosing, CloseReason.None, CloseReason.ApplicationExitCall
-                If WarehouseSlipLookup.m_SansyoInfo.LetFormClose = True Then
+                If FK03Nsk.m_SansyoInfo.LetFormClose = True Then
                     '更新した場合はそのまま閉じる
                 Else
                     ' Records the row for the caller. In multi-select mode it takes the first
@@ -465,7 +465,7 @@ Partial Public Class SlipSearchForm
                             ' renaming a member loses its saved width. A width is applied only
                             ' when the read returns 0, the value is numeric and it is at least 5.
                             ' Hidden columns keep their current width.
-                            If Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, WarehouseSlipLookup.colIdx_FK03Nsk).ToString(), sData) = 0 _
+                            If Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, FK03Nsk.colIdx_FK03Nsk).ToString(), sData) = 0 _
                             AndAlso IsNumeric(sData) AndAlso CInt(sData) >= 5 Then
                                 .Width = CInt(sData)
                             End If
@@ -495,7 +495,7 @@ Partial Public Class SlipSearchForm
                 ' All 12 columns are written, hidden ones too. There is no Try here, so an error
                 ' reaches the Disposed handler, which ignores it and skips the window values after
                 ' it.
-                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, WarehouseSlipLookup.colIdx_FK03Nsk).ToString(), CStr(.Columns(nColIdx).Width))
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, FK03Nsk.colIdx_FK03Nsk).ToString(), CStr(.Columns(nColIdx).Width))
             Next nColIdx
         End With
     End Sub
@@ -552,7 +552,7 @@ Partial Public Class SlipSearchForm
             txtLastChgYmd_Fr.Text = ""
             ' The log-data radio follows the caller's initial conditions. Any value other than
             ' Include selects Declude.
-            If m_InitialCond.Default_LogData = WarehouseSlipLookup.genmFK03NskInitialCond_LogData.Include Then
+            If m_InitialCond.Default_LogData = FK03Nsk.genmFK03NskInitialCond_LogData.Include Then
                 radLogData_Include.Checked = True
             Else
                 radLogData_Declude.Checked = True

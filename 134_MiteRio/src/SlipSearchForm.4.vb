@@ -120,7 +120,7 @@ Partial Public Class SlipSearchForm
 
             ' The criteria are reset and then refilled here. SearchData builds the SQL only after
             ' this returns 0.
-            With WarehouseSlipLookup.m_JokenFk03Nsk
+            With FK03Nsk.m_JokenFk03Nsk
                 .Initialize()
                 .IN_YMD_from = Me.txtInYmd_Fr.Text
                 .InDateTo = Me.txtInYmd_To.Text
@@ -167,11 +167,11 @@ Partial Public Class SlipSearchForm
                 ' Slip number is the sort key whenever neither of the other two sort options is
                 ' checked.
                 If Me.radSortField_DenYmd.Checked Then
-                    .SortField = WarehouseSlipLookup.genmFK03NskSort.SlipDate
+                    .SortField = FK03Nsk.genmFK03NskSort.SlipDate
                 ElseIf Me.radSortField_ChgYmd.Checked Then
-                    .SortField = WarehouseSlipLookup.genmFK03NskSort.ChangeDate
+                    .SortField = FK03Nsk.genmFK03NskSort.ChangeDate
                 Else
-                    .SortField = WarehouseSlipLookup.genmFK03NskSort.SlipNo
+                    .SortField = FK03Nsk.genmFK03NskSort.SlipNo
                 End If
 
                 If Me.radSortOrder_Desc.Checked Then
@@ -212,7 +212,7 @@ Partial Public Class SlipSearchForm
                 If ErrCheck_Joken(FocusCtl, strErrmsg) <> 0 Then
                     Exit Try
                 Else
-                    If WarehouseSlipLookup.MakeSqlRead_FK03Nsk(m_sSql, strErrmsg) <> 0 Then Exit Try
+                    If FK03Nsk.MakeSqlRead_FK03Nsk(m_sSql, strErrmsg) <> 0 Then Exit Try
                 End If
             End If
 
@@ -309,12 +309,12 @@ Partial Public Class SlipSearchForm
     ''' </summary>
     Private Sub SelectData()
         Dim strErrmsg As String = ""
-        Dim objSel As WarehouseSlipLookup.WarehouseSlipRow
+        Dim objSel As FK03Nsk.WarehouseSlipRow
 
-        objSel = New WarehouseSlipLookup.WarehouseSlipRow
+        objSel = New FK03Nsk.WarehouseSlipRow
 
         Try
-            WarehouseSlipLookup.m_SansyoInfo.SelectedList.Clear()
+            FK03Nsk.m_SansyoInfo.SelectedList.Clear()
             If m_InitialCond.CanMultiSelect Then
                 ' Grid rows map one-to-one to m_ds.Tables(0) rows from index 0, as filled in
                 ' bgwKnsk_RunWorkerCompleted, so grid row numbers index the table directly.
@@ -323,19 +323,19 @@ Partial Public Class SlipSearchForm
                 End If
                 For Each sel_range As FarPoint.Win.Spread.Model.CellRange In Me.spd1_Main.GetSelections
                     For ii As Integer = sel_range.Row To sel_range.Row + sel_range.RowCount - 1
-                        WarehouseSlipLookup.SetToStruct(m_ds.Tables(0).Rows(ii), objSel)
-                        WarehouseSlipLookup.m_SansyoInfo.SelectedList.Add(objSel)
+                        FK03Nsk.SetToStruct(m_ds.Tables(0).Rows(ii), objSel)
+                        FK03Nsk.m_SansyoInfo.SelectedList.Add(objSel)
                     Next
                 Next
             Else
                 If m_ds Is Nothing OrElse (m_ds.Tables.Count = 0) OrElse (m_ds.Tables(0).Rows.Count = 0) OrElse (Me.spd1_Main.ActiveRowIndex < 0) Then
                     Exit Try
                 End If
-                WarehouseSlipLookup.SetToStruct(m_ds.Tables(0).Rows(Me.spd1_Main.ActiveRowIndex), objSel)
-                WarehouseSlipLookup.m_SansyoInfo.SelectedList.Add(objSel)
+                FK03Nsk.SetToStruct(m_ds.Tables(0).Rows(Me.spd1_Main.ActiveRowIndex), objSel)
+                FK03Nsk.m_SansyoInfo.SelectedList.Add(objSel)
             End If
-            If WarehouseSlipLookup.m_SansyoInfo.SelectedList.Count > 0 Then
-                WarehouseSlipLookup.m_SansyoInfo.IsSelected = True
+            If FK03Nsk.m_SansyoInfo.SelectedList.Count > 0 Then
+                FK03Nsk.m_SansyoInfo.IsSelected = True
                 Me.Close()
             End If
 

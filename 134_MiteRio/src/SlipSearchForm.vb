@@ -79,7 +79,7 @@ Partial Public Class SlipSearchForm
     Private Const C_NSKDSP_EXENAME As String = "FkHb_D41S.exe"
 
     '条件から呼ばれたかをセットしておく、初期条件（変数）
-    Private m_InitialCond As WarehouseSlipLookup.gtypFK03NskInitialCond
+    Private m_InitialCond As FK03Nsk.gtypFK03NskInitialCond
 
 
     Private m_ds As DataSet

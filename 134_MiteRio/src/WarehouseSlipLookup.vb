@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 Imports System.Text
 
-Public Module WarehouseSlipLookup
+Public Module FK03Nsk
     Private Const C_MODULE_NAME As String = "FK03Nsk"      'とはいっても参照で使うことを考えていないモジュール
     ''' <summary>
     ''' Member names double as field names for MakeSqlRead_FK03Nsk. For example, SlipNo becomes

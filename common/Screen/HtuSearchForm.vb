@@ -11,7 +11,7 @@ Public Class HtuSearchForm
 
     Private Const C_MSGBOX_TITLE As String = "発注一覧参照"
 
-    Private ReadOnly m_InitialCond As HtuLookup.gtypFK03HtuInitialCond
+    Private ReadOnly m_InitialCond As FK03Htu.gtypFK03HtuInitialCond
     Private m_dt As DataTable
 
     Private txtHtuNoFr As New TextBox
@@ -36,7 +36,7 @@ Public Class HtuSearchForm
         {"CHOKUSO_NM1", "直送先名"}, {"TAN_RM", "担当者"}, {"TEKI_NM1", "摘要"}, {"LINE_CNT", "行数"},
         {"TOTAL_KIN", "合計金額"}, {"INPMAN_RM", "入力者"}, {"CHG_YMD", "変更日"}}
 
-    Public Sub New(ByVal PI_InitialCond As HtuLookup.gtypFK03HtuInitialCond)
+    Public Sub New(ByVal PI_InitialCond As FK03Htu.gtypFK03HtuInitialCond)
         m_InitialCond = PI_InitialCond
 
         Me.AutoScaleMode = AutoScaleMode.Font
@@ -107,21 +107,21 @@ Public Class HtuSearchForm
 
         ' 初期条件
         Select Case PI_InitialCond.Default_NyuukaFl
-            Case HtuLookup.genmFK03InitialCond_NyuukaFl.Mi
+            Case FK03Htu.genmFK03InitialCond_NyuukaFl.Mi
                 rdoNyuukaMi.Checked = True
-            Case HtuLookup.genmFK03InitialCond_NyuukaFl.All
+            Case FK03Htu.genmFK03InitialCond_NyuukaFl.All
                 rdoNyuukaSumi.Checked = True
             Case Else
                 rdoNyuukaAll.Checked = True
         End Select
-        chkLogData.Visible = (PI_InitialCond.Default_LogData <> HtuLookup.genmFK03HtuInitialCond_LogData.OutOfUse)
-        chkLogData.Checked = (PI_InitialCond.Default_LogData = HtuLookup.genmFK03HtuInitialCond_LogData.Include)
+        chkLogData.Visible = (PI_InitialCond.Default_LogData <> FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse)
+        chkLogData.Checked = (PI_InitialCond.Default_LogData = FK03Htu.genmFK03HtuInitialCond_LogData.Include)
 
         ' 検索 SQL が作れるか確かめる
         Dim strSql As String = ""
         Dim strErrMsg As String = ""
         SetJoken()
-        If HtuLookup.MakeSqlRead_FK03Htu(strSql, strErrMsg) <> 0 Then
+        If FK03Htu.MakeSqlRead_FK03Htu(strSql, strErrMsg) <> 0 Then
             MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Me.DialogResult = DialogResult.Abort
         End If
@@ -139,7 +139,7 @@ Public Class HtuSearchForm
 
     ''' <summary>画面の条件を m_JokenFk03Htu に入れる</summary>
     Private Sub SetJoken()
-        With HtuLookup.m_JokenFk03Htu
+        With FK03Htu.m_JokenFk03Htu
             .Initialize()
             .HTU_NO_from = txtHtuNoFr.Text
             .HTU_NO_to = txtHtuNoTo.Text
@@ -165,7 +165,7 @@ Public Class HtuSearchForm
         Dim strSql As String = ""
         Dim strErrMsg As String = ""
         SetJoken()
-        If HtuLookup.MakeSqlRead_FK03Htu(strSql, strErrMsg) <> 0 Then
+        If FK03Htu.MakeSqlRead_FK03Htu(strSql, strErrMsg) <> 0 Then
             MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Exit Sub
         End If
@@ -186,13 +186,13 @@ Public Class HtuSearchForm
         Next
         rows.Sort(Function(a, b) a.Index.CompareTo(b.Index))
 
-        HtuLookup.m_SansyoInfo.Initialize()
+        FK03Htu.m_SansyoInfo.Initialize()
         For Each r As DataGridViewRow In rows
-            Dim rec As HtuLookup.HtuRecord
-            HtuLookup.SetToStruct(CType(r.DataBoundItem, DataRowView).Row, rec)
-            HtuLookup.m_SansyoInfo.SelectedItems.Add(rec)
+            Dim rec As FK03Htu.HtuRecord
+            FK03Htu.SetToStruct(CType(r.DataBoundItem, DataRowView).Row, rec)
+            FK03Htu.m_SansyoInfo.SelectedItems.Add(rec)
         Next
-        HtuLookup.m_SansyoInfo.IsSelected = True
+        FK03Htu.m_SansyoInfo.IsSelected = True
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
