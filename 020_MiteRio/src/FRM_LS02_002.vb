@@ -1,11 +1,21 @@
 ''' <summary>
 ''' 輸入経費リスト　詳細設定：印刷するプリンタを選ぶ。選んだプリンタは
 ''' メイン画面（FRM_LS02_001）の ZenkaiPrinterName に保存し、印刷(F10)がそれを読む。
+''' 同じ詳細設定をもつ帳票（006 の FRM_LS44_002）は、保存先の ini セクション・キーと題名を渡して使う。
 ''' </summary>
 Public Class FRM_LS02_002
-    Private Const C_MSGBOX_TITLE As String = "輸入経費リスト"
+    Private ReadOnly C_MSGBOX_TITLE As String
+    Private ReadOnly m_IniSection As String
+    Private ReadOnly m_IniKey As String
 
     Public Sub New()
+        Me.New("FRM_LS02_001", "ZenkaiPrinterName", "輸入経費リスト")
+    End Sub
+
+    Protected Sub New(ByVal PI_IniSection As String, ByVal PI_IniKey As String, ByVal PI_Title As String)
+        C_MSGBOX_TITLE = PI_Title
+        m_IniSection = PI_IniSection
+        m_IniKey = PI_IniKey
 
         ' この呼び出しはデザイナーで必要です。
         InitializeComponent()
@@ -26,7 +36,7 @@ Public Class FRM_LS02_002
             Dim WANPrinterInfName As String = ""
 
             '前回選択プリンタ取得
-            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "FRM_LS02_001", "ZenkaiPrinterName", WANPrinterName) = 0 And WANPrinterName <> "" Then
+            If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_IniSection, m_IniKey, WANPrinterName) = 0 And WANPrinterName <> "" Then
                 WANPrinterInfName = Trim(WANPrinterName)
             End If
 
@@ -89,7 +99,7 @@ Public Class FRM_LS02_002
             End If
 
             '前回印刷プリンタの格納
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "FRM_LS02_001", "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, m_IniSection, m_IniKey, cboPrinter.SelectedItem.Text)
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()

@@ -54,8 +54,8 @@ Partial Public Class FRM_DL18_001
                         ' The taxed-detail layout uses the "_課税記載" marker cells, while the summary
                         ' branch writes "**明細_記号１". Each branch has to keep to its own template
                         ' cell names.
-                        .Cell("**明細_記号１_課税記載", 0, m_SeiqNow.cy).Value = "＊＊"
-                        .Cell("**明細_記号２", 0, m_SeiqNow.cy).Value = "＊＊"
+                        .Cell("**明細_記号１_課税記載", , m_SeiqNow.cy).Value = "＊＊"
+                        .Cell("**明細_記号２", , m_SeiqNow.cy).Value = "＊＊"
 
                         Select Case i Mod 2
                             Case 0
@@ -65,19 +65,19 @@ Partial Public Class FRM_DL18_001
                                     ' characters wide: "8" gets two spaces, "10" one and "100"
                                     ' none. A 0% rate prints no rate at all.
                                     Case CInt(drSeiq.Item("ZEIRIT")) >= 100
-                                        .Cell("**明細_合計_課税記載", 0, m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"
+                                        .Cell("**明細_合計_課税記載", , m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"
                                     Case 10 <= CInt(drSeiq.Item("ZEIRIT")) And CInt(drSeiq.Item("ZEIRIT")) < 100
-                                        .Cell("**明細_合計_課税記載", 0, m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & " " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"
+                                        .Cell("**明細_合計_課税記載", , m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & " " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"
                                     Case 0 <= CInt(drSeiq.Item("ZEIRIT")) And CInt(drSeiq.Item("ZEIRIT")) < 10
                                         If CInt(drSeiq.Item("ZEIRIT")) <> 0 Then
-                                            .Cell("**明細_合計_課税記載", 0, m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & "  " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"       '<v10.3>
+                                            .Cell("**明細_合計_課税記載", , m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & "  " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"       '<v10.3>
                                         Else
-                                            .Cell("**明細_合計_課税記載", 0, m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & ")"       '<v10.3>
+                                            .Cell("**明細_合計_課税記載", , m_SeiqNow.cy).Value = "税抜売上額(" & CStr(drSeiq.Item("KAZEI_RM")) & ")"       '<v10.3>
                                         End If
                                 End Select
                                 ' Sales lines take ZEIOFF and tax lines take IKKATUZEI from the
                                 ' same row.
-                                .Cell("**明細_金額", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(CDec(drSeiq.Item("ZEIOFF")))
+                                .Cell("**明細_金額", , m_SeiqNow.cy).Value = Com06.ToCurrency(CDec(drSeiq.Item("ZEIOFF")))
 
                             Case Else
                                 '消費税
@@ -85,12 +85,12 @@ Partial Public Class FRM_DL18_001
                                     ' The tax labels use the same spacing as the sales labels, so
                                     ' the two lines of a row line up.
                                     Case CInt(drSeiq.Item("ZEIRIT")) >= 100
-                                        .Cell("**明細_合計_課税記載", 0, m_SeiqNow.cy).Value = "消費税額(" & CStr(drSeiq.Item("KAZEI_RM")) & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"
+                                        .Cell("**明細_合計_課税記載", , m_SeiqNow.cy).Value = "消費税額(" & CStr(drSeiq.Item("KAZEI_RM")) & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"
                                     Case 10 <= CInt(drSeiq.Item("ZEIRIT")) And CInt(drSeiq.Item("ZEIRIT")) < 100
-                                        .Cell("**明細_合計_課税記載", 0, m_SeiqNow.cy).Value = "消費税額(" & CStr(drSeiq.Item("KAZEI_RM")) & " " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"       '<v10.3>
+                                        .Cell("**明細_合計_課税記載", , m_SeiqNow.cy).Value = "消費税額(" & CStr(drSeiq.Item("KAZEI_RM")) & " " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"       '<v10.3>
                                     Case 0 <= CInt(drSeiq.Item("ZEIRIT")) And CInt(drSeiq.Item("ZEIRIT")) < 10
                                         If CInt(drSeiq.Item("ZEIRIT")) <> 0 Then
-                                            .Cell("**明細_合計_課税記載", 0, m_SeiqNow.cy).Value = "消費税額(" & CStr(drSeiq.Item("KAZEI_RM")) & "  " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"       '<v10.3>
+                                            .Cell("**明細_合計_課税記載", , m_SeiqNow.cy).Value = "消費税額(" & CStr(drSeiq.Item("KAZEI_RM")) & "  " & CStr(CInt(drSeiq.Item("ZEIRIT"))) & "%)"       '<v10.3>
                                         Else
                                             '0%はスキップ
                                             intCnt0 += 1
@@ -101,7 +101,7 @@ Partial Public Class FRM_DL18_001
                                             Continue For
                                         End If
                                 End Select
-                                .Cell("**明細_金額", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(CDec(drSeiq.Item("IKKATUZEI")))
+                                .Cell("**明細_金額", , m_SeiqNow.cy).Value = Com06.ToCurrency(CDec(drSeiq.Item("IKKATUZEI")))
                                 intCnt0 += 1
                         End Select
 
@@ -116,12 +116,12 @@ Partial Public Class FRM_DL18_001
                         If MakeNewPage() < 0 Then Exit Try
                     End If
 
-                    .Cell("**明細_記号１_課税記載", 0, m_SeiqNow.cy).Value = "＊＊"
-                    .Cell("**明細_記号２", 0, m_SeiqNow.cy).Value = "＊＊"
-                    .Cell("**明細_合計", 0, m_SeiqNow.cy).Value = "合計売上額"
+                    .Cell("**明細_記号１_課税記載", , m_SeiqNow.cy).Value = "＊＊"
+                    .Cell("**明細_記号２", , m_SeiqNow.cy).Value = "＊＊"
+                    .Cell("**明細_合計", , m_SeiqNow.cy).Value = "合計売上額"
                     ' The total comes from the running totals of the billing customer, not from
                     ' the lines printed above.
-                    .Cell("**明細_金額", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki + m_SeiqNow.seqskKeiZei)
+                    .Cell("**明細_金額", , m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki + m_SeiqNow.seqskKeiZei)
 
                     '一行カウントアップ
                     m_SeiqNow.MeisaiCountUp()
@@ -134,19 +134,19 @@ Partial Public Class FRM_DL18_001
                             If MakeNewPage() < 0 Then Exit Try
                         End If
 
-                        .Cell("**明細_記号１", 0, m_SeiqNow.cy).Value = "＊＊"
-                        .Cell("**明細_記号２", 0, m_SeiqNow.cy).Value = "＊＊"
+                        .Cell("**明細_記号１", , m_SeiqNow.cy).Value = "＊＊"
+                        .Cell("**明細_記号２", , m_SeiqNow.cy).Value = "＊＊"
 
                         Select Case i
                             Case 0
-                                .Cell("**明細_合計", 0, m_SeiqNow.cy).Value = "税抜売上額"
-                                .Cell("**明細_金額", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki)
+                                .Cell("**明細_合計", , m_SeiqNow.cy).Value = "税抜売上額"
+                                .Cell("**明細_金額", , m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki)
                             Case 1
-                                .Cell("**明細_合計", 0, m_SeiqNow.cy).Value = "消費税額"
-                                .Cell("**明細_金額", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiZei)
+                                .Cell("**明細_合計", , m_SeiqNow.cy).Value = "消費税額"
+                                .Cell("**明細_金額", , m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiZei)
                             Case 2
-                                .Cell("**明細_合計", 0, m_SeiqNow.cy).Value = "合計売上額"
-                                .Cell("**明細_金額", 0, m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki + m_SeiqNow.seqskKeiZei)
+                                .Cell("**明細_合計", , m_SeiqNow.cy).Value = "合計売上額"
+                                .Cell("**明細_金額", , m_SeiqNow.cy).Value = Com06.ToCurrency(m_SeiqNow.seqskKeiNuki + m_SeiqNow.seqskKeiZei)
                         End Select
 
                         '一行カウントアップ

@@ -106,14 +106,14 @@ Partial Public Class PaymentDetailForm
 
                 ' The same header cells are refilled in KaiPageGoukei for every new page, so keep
                 ' the two blocks in sync.
-                .Cell("**会社コード", 0, 0).Value = CStr(FK01.gstrKaiCd)
-                .Cell("**会社略名", 0, 0).Value = CStr(FK01.gstrKaiRyk)
-                .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
-                .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LS04_Main.m_Joken.Key(1)
-                .Cell("**並べ替え２タイトル", 0, 0).Value = MDL_LS04_Main.m_Joken.Key(2)
-                .Cell("**並べ替え３タイトル", 0, 0).Value = MDL_LS04_Main.m_Joken.Key(3)
+                .Cell("**会社コード", 0).Value = CStr(FK01.gstrKaiCd)
+                .Cell("**会社略名", 0).Value = CStr(FK01.gstrKaiRyk)
+                .Cell("**条件", 0).Value = m_prtJoken.ToString
+                .Cell("**並べ替え１タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(1)
+                .Cell("**並べ替え２タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(2)
+                .Cell("**並べ替え３タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(3)
                 ' InvariantInfo keeps "/" as the separator whatever the current culture is.
-                .Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
+                .Cell("**作成日", 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
                 ' The sentinel cannot equal any real KEY1_CD or KEY2_CD, so the first row always
                 ' counts as a key change and prints both keys.
                 strBef_Key1 = "変更感知のためありえないKEY名を設定しています"
@@ -222,13 +222,13 @@ PrintDataIkkatu_ERR:
                 'テーブル項目表示
                 .Page.Repeat(1, MDL_LS04_Main.m_Joken.PageRowCount)
 
-                .Cell("**会社コード", 0, 0).Value = CStr(FK01.gstrKaiCd)
-                .Cell("**会社略名", 0, 0).Value = CStr(FK01.gstrKaiRyk)
-                .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
-                .Cell("**並べ替え１タイトル", 0, 0).Value = MDL_LS04_Main.m_Joken.Key(1)
-                .Cell("**並べ替え２タイトル", 0, 0).Value = MDL_LS04_Main.m_Joken.Key(2)
-                .Cell("**並べ替え３タイトル", 0, 0).Value = MDL_LS04_Main.m_Joken.Key(3)
-                .Cell("**作成日", 0, 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
+                .Cell("**会社コード", 0).Value = CStr(FK01.gstrKaiCd)
+                .Cell("**会社略名", 0).Value = CStr(FK01.gstrKaiRyk)
+                .Cell("**条件", 0).Value = m_prtJoken.ToString
+                .Cell("**並べ替え１タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(1)
+                .Cell("**並べ替え２タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(2)
+                .Cell("**並べ替え３タイトル", 0).Value = MDL_LS04_Main.m_Joken.Key(3)
+                .Cell("**作成日", 0).Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
                 ' The counter restarts so the next row goes to the first data line of the new
                 ' page.
                 m_xlsOutRowCount = 0

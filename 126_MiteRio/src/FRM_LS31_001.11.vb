@@ -228,10 +228,10 @@ Partial Public Class FRM_LS31_001
                                 ' MaeZei is subtracted here but added in the tax-included amount
                                 ' below. For example, SirZei 1,000, MaeZei 200 and GenZei 50 give
                                 ' 850 here and 1,250 plus the tax-off amounts there.
-                                .Cell("**仕入税", 0, row).Value = "(" & Format((wKeiDtl.SirZei - wKeiDtl.MaeZei + wKeiDtl.GenZei), "#,##0") & ")"
+                                .Cell("**仕入税", , row).Value = "(" & Format((wKeiDtl.SirZei - wKeiDtl.MaeZei + wKeiDtl.GenZei), "#,##0") & ")"
                             Else
-                                .Cell("**仕入税", 0, row).Attr.Format = "#,##0"
-                                .Cell("**仕入税", 0, row).Value = Format((wKeiDtl.SirZei - wKeiDtl.MaeZei + wKeiDtl.GenZei), "#,##0")
+                                .Cell("**仕入税", , row).Attr.Format = "#,##0"
+                                .Cell("**仕入税", , row).Value = Format((wKeiDtl.SirZei - wKeiDtl.MaeZei + wKeiDtl.GenZei), "#,##0")
                             End If
                         End If
                     Else
@@ -240,28 +240,28 @@ Partial Public Class FRM_LS31_001
                         If wKeiDtl.Genkake_Fl = 1 Then
                             If wKeiDtl.TaxProcFl <> FKDef.genmTaxProcFl.Nasi Then
                                 If wKeiDtl.TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
-                                    .Cell("**仕入税", 0, row).Value = "(" & Format((wKeiDtl.SirZei), "#,##0") & ")"
+                                    .Cell("**仕入税", , row).Value = "(" & Format((wKeiDtl.SirZei), "#,##0") & ")"
                                 Else
-                                    .Cell("**仕入税", 0, row).Attr.Format = "#,##0"
-                                    .Cell("**仕入税", 0, row).Value = Format(wKeiDtl.SirZei, "#,##0")
+                                    .Cell("**仕入税", , row).Attr.Format = "#,##0"
+                                    .Cell("**仕入税", , row).Value = Format(wKeiDtl.SirZei, "#,##0")
                                 End If
                             End If
                         ElseIf wKeiDtl.Genkake_Fl = 3 Then
                             If wKeiDtl.TaxProcFl <> FKDef.genmTaxProcFl.Nasi Then
                                 If wKeiDtl.TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
-                                    .Cell("**仕入税", 0, row).Value = "(" & Format((wKeiDtl.MaeZei), "#,##0") & ")"
+                                    .Cell("**仕入税", , row).Value = "(" & Format((wKeiDtl.MaeZei), "#,##0") & ")"
                                 Else
-                                    .Cell("**仕入税", 0, row).Attr.Format = "#,##0"
-                                    .Cell("**仕入税", 0, row).Value = Format(wKeiDtl.MaeZei, "#,##0")
+                                    .Cell("**仕入税", , row).Attr.Format = "#,##0"
+                                    .Cell("**仕入税", , row).Value = Format(wKeiDtl.MaeZei, "#,##0")
                                 End If
                             End If
                         Else
                             If wKeiDtl.TaxProcFl <> FKDef.genmTaxProcFl.Nasi Then
                                 If wKeiDtl.TaxProcFl = FKDef.genmTaxProcFl.DenUti Then
-                                    .Cell("**仕入税", 0, row).Value = "(" & Format((wKeiDtl.GenZei), "#,##0") & ")"
+                                    .Cell("**仕入税", , row).Value = "(" & Format((wKeiDtl.GenZei), "#,##0") & ")"
                                 Else
-                                    .Cell("**仕入税", 0, row).Attr.Format = "#,##0"
-                                    .Cell("**仕入税", 0, row).Value = Format(wKeiDtl.GenZei, "#,##0")
+                                    .Cell("**仕入税", , row).Attr.Format = "#,##0"
+                                    .Cell("**仕入税", , row).Value = Format(wKeiDtl.GenZei, "#,##0")
                                 End If
                             End If
                         End If
@@ -270,39 +270,39 @@ Partial Public Class FRM_LS31_001
                     ' clearing dates exist.
                     If wKeiDtl.Genkake_Fl = 1 Then
                         If wKeiDtl.ExistOtherKesiYmd Then
-                            .Cell("**消込支払日", 0, row).Value = Com06_DayFmt(wKeiDtl.KesiYmd) & "他"
+                            .Cell("**消込支払日", , row).Value = Com06_DayFmt(wKeiDtl.KesiYmd) & "他"
                         Else
-                            .Cell("**消込支払日", 0, row).Value = Com06_DayFmt(wKeiDtl.KesiYmd)
+                            .Cell("**消込支払日", , row).Value = Com06_DayFmt(wKeiDtl.KesiYmd)
                         End If
                     End If
                 End If
                 If Not PI_AllKei Then
-                    .Cell("**品名", 0, row).Value = "＊　" & wKeiDtl.KeiNm & " (" & wKeiDtl.DenNo & ")計　＊"
+                    .Cell("**品名", , row).Value = "＊　" & wKeiDtl.KeiNm & " (" & wKeiDtl.DenNo & ")計　＊"
                 Else
-                    .Cell("**品名", 0, row).Value = "＊　" & wKeiDtl.KeiNm & "計　＊"
+                    .Cell("**品名", , row).Value = "＊　" & wKeiDtl.KeiNm & "計　＊"
 
                 End If
                 If PI_AllKei Or wKeiDtl.DataType = "1" Then
                     ' 仕入金額
-                    .Cell("**仕入金額", 0, row).Attr.Format = "#,##0"
-                    .Cell("**仕入金額", 0, row).Value = wKeiDtl.SirKin
+                    .Cell("**仕入金額", , row).Attr.Format = "#,##0"
+                    .Cell("**仕入金額", , row).Value = wKeiDtl.SirKin
                     ' A zero unreconciled amount leaves the cell blank.
                     If wKeiDtl.MiKesiKin <> 0 Then
-                        .Cell("**未消込額", 0, row).Attr.Format = "#,##0"
-                        .Cell("**未消込額", 0, row).Value = wKeiDtl.MiKesiKin
+                        .Cell("**未消込額", , row).Attr.Format = "#,##0"
+                        .Cell("**未消込額", , row).Value = wKeiDtl.MiKesiKin
                     End If
-                    .Cell("**税込額", 0, row).Attr.Format = "#,##0"
+                    .Cell("**税込額", , row).Attr.Format = "#,##0"
                     ' The tax-included amount is all three tax-off amounts plus all three taxes.
                     ' For example, 10,000 + 0 + 0 + (1,000 + 0 + 0) gives 11,000.
-                    .Cell("**税込額", 0, row).Value = wKeiDtl.SirZeiOff + wKeiDtl.MaeZeiOff + wKeiDtl.GenZeiOff +
+                    .Cell("**税込額", , row).Value = wKeiDtl.SirZeiOff + wKeiDtl.MaeZeiOff + wKeiDtl.GenZeiOff +
                                                     (wKeiDtl.SirZei + wKeiDtl.MaeZei + wKeiDtl.GenZei)
                 End If
                 If PI_AllKei Or wKeiDtl.DataType = "3" Then
                     ' 支払金額
-                    .Cell("**支払額", 0, row).Attr.Format = "#,##0"
+                    .Cell("**支払額", , row).Attr.Format = "#,##0"
                     ' This is the default payment amount. For example, KaiShaKin -5,000 and
                     ' MaeShaKin 2,000 give 7,000. The block below may replace it.
-                    .Cell("**支払額", 0, row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin
+                    .Cell("**支払額", , row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin
                 End If
                 ' Unless only cash purchases are selected (GenkinSir on, KaikakeSir and
                 ' MaeHaraiSir off), this block overwrites the payment amount written above. A
@@ -315,42 +315,42 @@ Partial Public Class FRM_LS31_001
                                 ' Only the prepayment target shows the transfer amount as
                                 ' positive; the all and default targets negate it.
                                 If m_Joken.Taisyo = Taisyo.Mae Then
-                                    .Cell("**支払額", 0, row).Attr.Format = "#,##0"
-                                    .Cell("**支払額", 0, row).Value = wKeiDtl.MaeFuriShaKin
+                                    .Cell("**支払額", , row).Attr.Format = "#,##0"
+                                    .Cell("**支払額", , row).Value = wKeiDtl.MaeFuriShaKin
                                 ElseIf m_Joken.Taisyo = Taisyo.All Then
                                     ' 支払先別
-                                    .Cell("**支払額", 0, row).Attr.Format = "#,##0"
-                                    .Cell("**支払額", 0, row).Value = wKeiDtl.MaeFuriShaKin * -1
+                                    .Cell("**支払額", , row).Attr.Format = "#,##0"
+                                    .Cell("**支払額", , row).Value = wKeiDtl.MaeFuriShaKin * -1
                                 Else
                                     ' 現掛
-                                    .Cell("**支払額", 0, row).Attr.Format = "#,##0"
-                                    .Cell("**支払額", 0, row).Value = wKeiDtl.MaeFuriShaKin * -1
+                                    .Cell("**支払額", , row).Attr.Format = "#,##0"
+                                    .Cell("**支払額", , row).Value = wKeiDtl.MaeFuriShaKin * -1
                                 End If
                             ElseIf wKeiDtl.Shaden_Syu_Fl = 0 Then
                                 ' 支払金額
-                                .Cell("**支払額", 0, row).Attr.Format = "#,##0"
-                                .Cell("**支払額", 0, row).Value = wKeiDtl.KaiShaKin * -1
+                                .Cell("**支払額", , row).Attr.Format = "#,##0"
+                                .Cell("**支払額", , row).Value = wKeiDtl.KaiShaKin * -1
                             End If
 
                         ElseIf wKeiDtl.Genkake_Fl = 3 Then
                             ' 支払金額
-                            .Cell("**支払額", 0, row).Attr.Format = "#,##0"
-                            .Cell("**支払額", 0, row).Value = wKeiDtl.MaeShaKin
+                            .Cell("**支払額", , row).Attr.Format = "#,##0"
+                            .Cell("**支払額", , row).Value = wKeiDtl.MaeShaKin
                         Else
                             If m_Joken.Taisyo = Taisyo.All Then
                                 ' 支払先別
-                                .Cell("**支払額", 0, row).Attr.Format = "#,##0"
+                                .Cell("**支払額", , row).Attr.Format = "#,##0"
                                 ' The all and default targets subtract MaeFuriShaKin, while the
                                 ' prepayment target below adds it.
-                                .Cell("**支払額", 0, row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin - wKeiDtl.MaeFuriShaKin
+                                .Cell("**支払額", , row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin - wKeiDtl.MaeFuriShaKin
                             ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                                 ' 前払い仕入
-                                .Cell("**支払額", 0, row).Attr.Format = "#,##0"
-                                .Cell("**支払額", 0, row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin + wKeiDtl.MaeFuriShaKin
+                                .Cell("**支払額", , row).Attr.Format = "#,##0"
+                                .Cell("**支払額", , row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin + wKeiDtl.MaeFuriShaKin
                             Else
                                 ' 現掛
-                                .Cell("**支払額", 0, row).Attr.Format = "#,##0"
-                                .Cell("**支払額", 0, row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin - wKeiDtl.MaeFuriShaKin
+                                .Cell("**支払額", , row).Attr.Format = "#,##0"
+                                .Cell("**支払額", , row).Value = wKeiDtl.KaiShaKin * -1 + wKeiDtl.MaeShaKin - wKeiDtl.MaeFuriShaKin
                             End If
                         End If
                     End If
@@ -361,22 +361,22 @@ Partial Public Class FRM_LS31_001
                     If Not m_Joken.chkSirsk_Out Then
                         If m_Joken.Taisyo = Taisyo.All Then
                             '残高
-                            .Cell("**残高_買掛", 0, row).Attr.Format = "#,##0"
+                            .Cell("**残高_買掛", , row).Attr.Format = "#,##0"
                             ' This uses the start balances, not KaiCurrentZan or MaeCurrentZan.
                             ' For example, 100,000 + 11,000 + (-5,000) + 0 gives 106,000.
-                            .Cell("**残高_買掛", 0, row).Value = wKeiDtl.KaiStartZan + wKeiDtl.SirZeikomi + wKeiDtl.KaiShaKin + wKeiDtl.MaeFuriShaKin
-                            .Cell("**残高_前払", 0, row).Attr.Format = "#,##0"
+                            .Cell("**残高_買掛", , row).Value = wKeiDtl.KaiStartZan + wKeiDtl.SirZeikomi + wKeiDtl.KaiShaKin + wKeiDtl.MaeFuriShaKin
+                            .Cell("**残高_前払", , row).Attr.Format = "#,##0"
                             ' MaeFuriShaKin is added to both the payable and the prepayment
                             ' balance.
-                            .Cell("**残高_前払", 0, row).Value = wKeiDtl.MaeStartZan + wKeiDtl.MaeZeikomi + wKeiDtl.MaeShaKin + wKeiDtl.MaeFuriShaKin
+                            .Cell("**残高_前払", , row).Value = wKeiDtl.MaeStartZan + wKeiDtl.MaeZeikomi + wKeiDtl.MaeShaKin + wKeiDtl.MaeFuriShaKin
                         ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                             '残高
-                            .Cell("**残高_前払", 0, row).Attr.Format = "#,##0"
-                            .Cell("**残高_前払", 0, row).Value = wKeiDtl.MaeStartZan + wKeiDtl.MaeZeikomi + wKeiDtl.MaeShaKin + wKeiDtl.MaeFuriShaKin
+                            .Cell("**残高_前払", , row).Attr.Format = "#,##0"
+                            .Cell("**残高_前払", , row).Value = wKeiDtl.MaeStartZan + wKeiDtl.MaeZeikomi + wKeiDtl.MaeShaKin + wKeiDtl.MaeFuriShaKin
                         Else
                             '残高
-                            .Cell("**残高_買掛", 0, row).Attr.Format = "#,##0"
-                            .Cell("**残高_買掛", 0, row).Value = wKeiDtl.KaiStartZan + wKeiDtl.SirZeikomi + wKeiDtl.KaiShaKin + wKeiDtl.MaeFuriShaKin
+                            .Cell("**残高_買掛", , row).Attr.Format = "#,##0"
+                            .Cell("**残高_買掛", , row).Value = wKeiDtl.KaiStartZan + wKeiDtl.SirZeikomi + wKeiDtl.KaiShaKin + wKeiDtl.MaeFuriShaKin
                         End If
                     End If
                 End If
@@ -426,25 +426,25 @@ Partial Public Class FRM_LS31_001
                 If m_Joken.GenkinSir = False OrElse m_Joken.KaikakeSir OrElse m_Joken.MaeHaraiSir Then
                     If m_Joken.Taisyo = Taisyo.All Then
                         '残高
-                        .Cell("**残高_前払", 0, row).Attr.Format = "#,##0"
-                        .Cell("**残高_前払", 0, row).Value = m_sirKei.MaeStartZan
+                        .Cell("**残高_前払", , row).Attr.Format = "#,##0"
+                        .Cell("**残高_前払", , row).Value = m_sirKei.MaeStartZan
                         '繰越
-                        .Cell("**品名", 0, row).Value = "　　　　　　　　　　　　　　【繰越】"
+                        .Cell("**品名", , row).Value = "　　　　　　　　　　　　　　【繰越】"
                         '残高
-                        .Cell("**残高_買掛", 0, row).Attr.Format = "#,##0"
-                        .Cell("**残高_買掛", 0, row).Value = m_sirKei.KaiStartZan
+                        .Cell("**残高_買掛", , row).Attr.Format = "#,##0"
+                        .Cell("**残高_買掛", , row).Value = m_sirKei.KaiStartZan
                     ElseIf m_Joken.Taisyo = Taisyo.Mae Then
                         '残高
-                        .Cell("**残高_前払", 0, row).Attr.Format = "#,##0"
-                        .Cell("**残高_前払", 0, row).Value = m_sirKei.MaeStartZan
+                        .Cell("**残高_前払", , row).Attr.Format = "#,##0"
+                        .Cell("**残高_前払", , row).Value = m_sirKei.MaeStartZan
                         '繰越
-                        .Cell("**品名", 0, row).Value = "　　　　　　　　　　　　　　【繰越】"
+                        .Cell("**品名", , row).Value = "　　　　　　　　　　　　　　【繰越】"
                     Else
                         '繰越
-                        .Cell("**品名", 0, row).Value = "　　　　　　　　　　　　　　【繰越】"
+                        .Cell("**品名", , row).Value = "　　　　　　　　　　　　　　【繰越】"
                         '残高
-                        .Cell("**残高_買掛", 0, row).Attr.Format = "#,##0"
-                        .Cell("**残高_買掛", 0, row).Value = m_sirKei.KaiStartZan
+                        .Cell("**残高_買掛", , row).Attr.Format = "#,##0"
+                        .Cell("**残高_買掛", , row).Value = m_sirKei.KaiStartZan
                     End If
                 End If
             End With

@@ -217,20 +217,20 @@ Partial Public Class FRM_LU31_001
                 ' Each Taisyo case writes only the balance columns it shows, and the carried-over
                 ' label is written in all three.
                 If m_Joken.Taisyo = Taisyo.All Then
-                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
+                    .Cell("**残高_前受", , m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_前受", , m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
                     ' The full-width spaces push the label to the right within the item name cell.
-                    .Cell("**品名", 0, m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
-                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Value = m_tokKei.UriStartZan
+                    .Cell("**品名", , m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
+                    .Cell("**残高_売掛", , m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_売掛", , m_xlsOutRowCount).Value = m_tokKei.UriStartZan
                 ElseIf m_Joken.Taisyo = Taisyo.Mae Then
-                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_前受", 0, m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
-                    .Cell("**品名", 0, m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
+                    .Cell("**残高_前受", , m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_前受", , m_xlsOutRowCount).Value = m_tokKei.MaeStartZan
+                    .Cell("**品名", , m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
                 Else
-                    .Cell("**品名", 0, m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
-                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Attr.Format = "#,##0"
-                    .Cell("**残高_売掛", 0, m_xlsOutRowCount).Value = m_tokKei.UriStartZan
+                    .Cell("**品名", , m_xlsOutRowCount).Value = "　　　　　　　　　　　　　　【繰越】"
+                    .Cell("**残高_売掛", , m_xlsOutRowCount).Attr.Format = "#,##0"
+                    .Cell("**残高_売掛", , m_xlsOutRowCount).Value = m_tokKei.UriStartZan
                 End If
             End With
 

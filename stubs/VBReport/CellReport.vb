@@ -114,8 +114,8 @@ Namespace AdvanceSoftware.VBReport
             End Get
         End Property
 
-        ''' <summary>マークセル (相対位置 dx 列, dy 行)。</summary>
-        Public Function Cell(ByVal mark As String, ByVal dx As Integer, ByVal dy As Integer) As ReportCell
+        ''' <summary>マークセル (相対位置 dx 列, dy 行。省いた位置は 0)。</summary>
+        Public Function Cell(ByVal mark As String, Optional ByVal dx As Integer = 0, Optional ByVal dy As Integer = 0) As ReportCell
             Dim st As ReportState = RequirePage()
             Dim pos As MarkPosition = Nothing
             If Not st.Marks.TryGetValue(mark.Trim(), pos) Then
