@@ -55,6 +55,8 @@ Namespace GrapeCity.Win.Editors
         Public ReadOnly Property SubItems As New SubItemCollection()
         Public Property Tag As Object
         Public Property Visible As Boolean = True
+        ''' <summary>False: the row is listed greyed and the user can't pick it.</summary>
+        Public Property Enabled As Boolean = True
 
         ''' <summary>The text of the first sub-item (setting it sets that sub-item's value).</summary>
         Public Property Text As String
@@ -321,7 +323,7 @@ Namespace GrapeCity.Win.Editors
         End Sub
 
         Private Sub SelectByUser(i As Integer)
-            If i = _selectedIndex Then Return
+            If i = _selectedIndex OrElse Not _items(i).Enabled Then Return
             SetSelectedIndex(i, True)
             Modified = True
         End Sub
@@ -539,7 +541,7 @@ Namespace GrapeCity.Win.Editors
                     Dim it = _owner.Items(i)
                     Dim y = 1 + _headerHeight + (pos - _top) * _rowHeight
                     Dim back = If(templates.Count > 0, templates(pos Mod templates.Count).BackColor, SystemColors.Window)
-                    Dim fore = _owner.ForeColor
+                    Dim fore = If(it.Enabled, _owner.ForeColor, SystemColors.GrayText)
                     If i = CursorItem Then
                         back = If(_owner.ListSelectedItemStyle.BackColor.IsEmpty, SystemColors.Highlight, _owner.ListSelectedItemStyle.BackColor)
                         fore = If(_owner.ListSelectedItemStyle.ForeColor.IsEmpty, SystemColors.HighlightText, _owner.ListSelectedItemStyle.ForeColor)
