@@ -46,7 +46,7 @@ Partial Public Class DepositEntryForm
                         ' label must be set before this call.
                         cnt = FK25_GetTukaIdx(CurrencyList, CurrencyLabel.Text)
 
-                        Dim objTuka As CurrencyRecord
+                        Dim objTuka As MDL_FK25.gtypFK25Tuka
                         objTuka = CurrencyList.Item(cnt)
                         If objTuka.KIN_KETA > 0 Then
                             strFormat = strFormat & "." & New String("0"c, objTuka.KIN_KETA)
@@ -136,7 +136,7 @@ Partial Public Class DepositEntryForm
                         typBd.DENKU_CD = "618"
                         Dim iDenkuRecIdx As Integer = FK07_GetDenkuIdx(m_DenkuNykAll, typBd.DENKU_CD)
                         ' If code 618 is missing from the slip-type master, this returns -255 with
-                        ' a message. Lines added before that point stay in PO_NykData.Bd.
+                        ' a message. Lines added before that point stay in PO_NykData.Details.
                         If iDenkuRecIdx = -1 Then
                             '該当の伝区なし
                             PO_ErrMsg = "システムエラーです。" & vbCrLf & "伝区マスタに伝区コード＝" & typBd.DENKU_CD & "のレコードがありません。"
@@ -149,13 +149,13 @@ Partial Public Class DepositEntryForm
                         typBd.SIRSK_CD = PI_ShaData.SIRSK_CD.Trim
                         typBd.SIRSK_RM = PI_ShaData.SIRSK_RM.Trim
 
-                        PO_NykData.Bd.Add(typBd)
+                        PO_NykData.Details.Add(typBd)
                     End If
                 Next
             End With
 
             ' Returns 15 when no shipment line matched; the header fields are still filled.
-            If PO_NykData.Bd.Count = 0 Then
+            If PO_NykData.Details.Count = 0 Then
                 iRet = 15
                 Exit Try
             End If
@@ -214,7 +214,7 @@ Partial Public Class DepositEntryForm
                 End If
                 ' PO_ErrMsg is not assigned at the start of this method, so on this -255 path the
                 ' caller receives whatever it passed in.
-                If FK02_Search_Tanto(.TAN_CD, False, SirskUseKind.SiyoAll, "", "") < 0 Then
+                If FK02_Search_Tanto(.TAN_CD, False, FK02Siyokbn.SiyoAll, "", "") < 0 Then
                     iRet = -255
                     Exit Try
                 Else
@@ -272,8 +272,8 @@ Partial Public Class DepositEntryForm
         Try
             PO_ErrMsg = ""
 
-            For idx As Integer = 0 To m_NykNew.Bd.Count - 1
-                wkBd = m_NykNew.Bd(idx)
+            For idx As Integer = 0 To m_NykNew.Details.Count - 1
+                wkBd = m_NykNew.Details(idx)
 
                 ' Sequence numbers and stamps are cleared on every line whether or not the
                 ' customer changed, and the counter is set to -1.
@@ -293,7 +293,7 @@ Partial Public Class DepositEntryForm
                     End Select
                 End If
 
-                m_NykNew.Bd(idx) = wkBd
+                m_NykNew.Details(idx) = wkBd
             Next
 
             iRet = 0
@@ -641,7 +641,7 @@ Partial Public Class DepositEntryForm
 
             ' A nonzero result from the dialog returns -255 without a message, and PO_SelIdx is
             ' whatever the dialog left.
-            If ShowSansyo(Me, "伝票No", dtgColStyles, SansyoLst, PO_SelIdx) <> 0 Then
+            If FK05.ShowSansyo(Me, "伝票No", dtgColStyles, SansyoLst, PO_SelIdx) <> 0 Then
                 Exit Try
             End If
 

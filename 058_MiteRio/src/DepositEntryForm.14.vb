@@ -30,21 +30,21 @@ Partial Public Class DepositEntryForm
             With m_SpdInfo
                 ' A record spans several sheet rows, so each cell is addressed as the record's
                 ' first row plus the field's Dan offset, in the field's Retu column.
-                Denku_Cd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_Denku).Dan, .Fld(COL_ID.Denku10_Denku).Retu)
+                Denku_Cd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.DENKU_CD).Dan, .Fld(FieldId.DENKU_CD).Retu)
                 FK07.FK07_GetDenkuIdx(m_Denku, Denku_Cd)
-                BUMON_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonCd).Dan, .Fld(COL_ID.Denku10_BumonCd).Retu)
-                Den_Ymd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.DenYmd).Dan, .Fld(COL_ID.DenYmd).Retu)
-                TEGATA_KIJITU = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.SiyoKijitu).Dan, .Fld(COL_ID.SiyoKijitu).Retu)
+                BUMON_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_CD).Dan, .Fld(FieldId.KOZA_CD).Retu)
+                Den_Ymd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu)
+                TEGATA_KIJITU = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu)
 
                 Select Case Denku_Cd
                     Case "614", "684", "61D", "61F"
                         'スプレッドの日付を入替えます。
                         If BUMON_CD = "" AndAlso Trim(m_Toksk.KOZA_CD) <> "" Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonCd).Dan, .Fld(COL_ID.Denku10_BumonCd).Retu, _
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_CD).Dan, .Fld(FieldId.KOZA_CD).Retu, _
                                                         Trim(m_Toksk.KOZA_CD))
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonNm).Dan, .Fld(COL_ID.Denku10_BumonNm).Retu, _
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, _
                                                         Trim(m_Toksk.KOZA_NM))
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.KouzaSyu).Dan, .Fld(COL_ID.KouzaSyu).Retu, _
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_SYU_NM).Dan, .Fld(FieldId.KOZA_SYU_NM).Retu, _
                                                         GetKozaSyuNm(m_Toksk.KOZA_SYU))
                         End If
 
@@ -52,7 +52,7 @@ Partial Public Class DepositEntryForm
                         ' date.
                         If Den_Ymd = "" AndAlso txtDenYmd.Text.Trim <> "" Then
                             Den_Ymd = txtDenYmd.Text
-                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.DenYmd).Dan, .Fld(COL_ID.DenYmd).Retu, _
+                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, _
                                                         Den_Ymd)
                         End If
 
@@ -67,56 +67,56 @@ Partial Public Class DepositEntryForm
                             ' Invariant culture keeps the yyyyMMdd text in Gregorian digits
                             ' whatever calendar the user's settings use.
                             TEGATA_KIJITU = wDate.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
-                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.SiyoKijitu).Dan, .Fld(COL_ID.SiyoKijitu).Retu, _
+                            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, _
                                                         TEGATA_KIJITU)
                         End If
                         ' The offset-supplier cells are used only by code 618, so every other code
                         ' clears them.
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Sousai).Dan, .Fld(COL_ID.Sousai).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.SousaiRyaku).Dan, .Fld(COL_ID.SousaiRyaku).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_CD).Dan, .Fld(FieldId.SIRSK_CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, "")
 
                     Case "610", "611", "613", "680", "681", "683", "61W", "61X"
                         'スプレッドの日付を入替えます。
                         If BUMON_CD = "" AndAlso Trim(m_Toksk.KOZA_CD) <> "" Then
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonCd).Dan, .Fld(COL_ID.Denku10_BumonCd).Retu, _
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_CD).Dan, .Fld(FieldId.KOZA_CD).Retu, _
                                                         Trim(m_Toksk.KOZA_CD))
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonNm).Dan, .Fld(COL_ID.Denku10_BumonNm).Retu, _
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, _
                                                         Trim(m_Toksk.KOZA_NM))
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.KouzaSyu).Dan, .Fld(COL_ID.KouzaSyu).Retu, _
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_SYU_NM).Dan, .Fld(FieldId.KOZA_SYU_NM).Retu, _
                                                         GetKozaSyuNm(m_Toksk.KOZA_SYU))
                         End If
                         ' These codes keep the account but always clear the bill number, date and
                         ' due date, even if already entered.
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.TegataNo).Dan, .Fld(COL_ID.TegataNo).Retu, "")
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.DenYmd).Dan, .Fld(COL_ID.DenYmd).Retu, "")
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.SiyoKijitu).Dan, .Fld(COL_ID.SiyoKijitu).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Sousai).Dan, .Fld(COL_ID.Sousai).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.SousaiRyaku).Dan, .Fld(COL_ID.SousaiRyaku).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_CD).Dan, .Fld(FieldId.SIRSK_CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, "")
 
                     Case "618"   '618:A/P相殺
 
                         ' An offset against payables uses no bank account or dates, only the
                         ' customer's offset supplier.
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonCd).Dan, .Fld(COL_ID.Denku10_BumonCd).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonNm).Dan, .Fld(COL_ID.Denku10_BumonNm).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.KouzaSyu).Dan, .Fld(COL_ID.KouzaSyu).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.TegataNo).Dan, .Fld(COL_ID.TegataNo).Retu, "")
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.DenYmd).Dan, .Fld(COL_ID.DenYmd).Retu, "")
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.SiyoKijitu).Dan, .Fld(COL_ID.SiyoKijitu).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Sousai).Dan, .Fld(COL_ID.Sousai).Retu, m_Toksk.SOUSAI_SIRSK_CD)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.SousaiRyaku).Dan, .Fld(COL_ID.SousaiRyaku).Retu, m_Toksk.SOUSAI_SIRSK_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_CD).Dan, .Fld(FieldId.KOZA_CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_SYU_NM).Dan, .Fld(FieldId.KOZA_SYU_NM).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_CD).Dan, .Fld(FieldId.SIRSK_CD).Retu, m_Toksk.SOUSAI_SIRSK_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, m_Toksk.SOUSAI_SIRSK_RM)
 
                     ' Any other code, including a blank one, clears every dependent cell.
                     Case Else
                         'スプレッドの関連項目をクリアする。
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonCd).Dan, .Fld(COL_ID.Denku10_BumonCd).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Denku10_BumonNm).Dan, .Fld(COL_ID.Denku10_BumonNm).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.KouzaSyu).Dan, .Fld(COL_ID.KouzaSyu).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.TegataNo).Dan, .Fld(COL_ID.TegataNo).Retu, "")
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.DenYmd).Dan, .Fld(COL_ID.DenYmd).Retu, "")
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(COL_ID.SiyoKijitu).Dan, .Fld(COL_ID.SiyoKijitu).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.Sousai).Dan, .Fld(COL_ID.Sousai).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(COL_ID.SousaiRyaku).Dan, .Fld(COL_ID.SousaiRyaku).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_CD).Dan, .Fld(FieldId.KOZA_CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_SYU_NM).Dan, .Fld(FieldId.KOZA_SYU_NM).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_CD).Dan, .Fld(FieldId.SIRSK_CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, "")
 
                 End Select
             End With

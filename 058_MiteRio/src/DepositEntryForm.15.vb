@@ -39,95 +39,95 @@ Partial Public Class DepositEntryForm
 
         Try
             With m_SpdInfo
-                ' The account code is read first because the editable set below depends on it.
+                ' The deposit kind code (DENKU_CD) is read first because the editable set below depends on it.
                 ' Each field sits at PI_FirstRow plus its Dan row offset, in column Retu.
-                wstrFUTAI_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(typColName.FUTAI_CD).Dan, .Fld(typColName.FUTAI_CD).Retu)
+                wstrFUTAI_CD = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FieldId.DENKU_CD).Dan, .Fld(FieldId.DENKU_CD).Retu)
 
                 ' Offset detail entry, and any row while FURI_OYA_DATA_NO is nonzero, lock the
-                ' amount and bill fields. Only the remark stays open, plus FURI_OYA_KAMOKU when
+                ' amount and bill fields. Only the remark stays open, plus CHECK_MK when
                 ' FURI_OYA_DATA_NO is 0.
                 If PI_IsDoujiSousai = True Or m_NykOld.FURI_OYA_DATA_NO <> 0 Then
                     '同時相殺明細入力の場合
 
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.S_KBN).Dan, .Fld(typColName.S_KBN).Retu, False)       '消込区分
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.TEGATA_NO).Dan, .Fld(typColName.TEGATA_NO).Retu, False) '手形NO
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.SIHARAI_KIGEN).Dan, .Fld(typColName.SIHARAI_KIGEN).Retu, False) '支払期限
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.HAKOU_YMD).Dan, .Fld(typColName.HAKOU_YMD).Retu, False) '発行日
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BANKCODE).Dan, .Fld(typColName.BANKCODE).Retu, False)   '行内コード
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.NYUDEN_KIN).Dan, .Fld(typColName.NYUDEN_KIN).Retu, False) '入金額
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.END_SIHARAI_KIN).Dan, .Fld(typColName.END_SIHARAI_KIN).Retu, False) '振込時手数料
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.SIWAKE_KA_CD).Dan, .Fld(typColName.SIWAKE_KA_CD).Retu, False) '仕訳科目コード
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, False)       'ﾁｪｯｸ
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, False) '手形番号
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, False) '手形期日
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, False) '振日
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, False)   '口座
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KIN).Dan, .Fld(FieldId.KIN).Retu, False) '金額
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, False) '仕入先
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.DENKU_RM).Dan, .Fld(FieldId.DENKU_RM).Retu, False) '電区
                     If m_NykOld.FURI_OYA_DATA_NO <> 0 Then
-                        '振分親データの場合、振込先不可
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.FURI_OYA_KAMOKU).Dan, .Fld(typColName.FURI_OYA_KAMOKU).Retu, False) '振込先起票科目
+                        '振分親データの場合、ﾁｪｯｸ不可
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, False) 'ﾁｪｯｸ
                     Else
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.FURI_OYA_KAMOKU).Dan, .Fld(typColName.FURI_OYA_KAMOKU).Retu, True) '振込先起票科目
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, True) 'ﾁｪｯｸ
                     End If
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.FURI_KOMOKU).Dan, .Fld(typColName.FURI_KOMOKU).Retu, False) '総勘定科目
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.DENKU_RM).Dan, .Fld(FieldId.DENKU_RM).Retu, False) '電区
 
-                    spd1_Main.Cells(PI_FirstRow + .Fld(typColName.BIK_DTL).Dan, .Fld(typColName.BIK_DTL).Retu).Locked = False    '取消時の備考
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BIK_DTL).Dan, .Fld(typColName.BIK_DTL).Retu, True)
+                    spd1_Main.Cells(PI_FirstRow + .Fld(FieldId.BIKOU).Dan, .Fld(FieldId.BIKOU).Retu).Locked = False    '備考
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.BIKOU).Dan, .Fld(FieldId.BIKOU).Retu, True)
                 Else
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.FURI_KOMOKU).Dan, .Fld(typColName.FURI_KOMOKU).Retu, True) '総勘定科目
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.FURI_OYA_KAMOKU).Dan, .Fld(typColName.FURI_OYA_KAMOKU).Retu, True) '振込先起票科目
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.DENKU_RM).Dan, .Fld(FieldId.DENKU_RM).Retu, True) '電区
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, True) 'ﾁｪｯｸ
 
-                    spd1_Main.Cells(PI_FirstRow + .Fld(typColName.BIK_DTL).Dan, .Fld(typColName.BIK_DTL).Retu).Locked = False    '取消時の備考
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BIK_DTL).Dan, .Fld(typColName.BIK_DTL).Retu, True)
+                    spd1_Main.Cells(PI_FirstRow + .Fld(FieldId.BIKOU).Dan, .Fld(FieldId.BIKOU).Retu).Locked = False    '備考
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.BIKOU).Dan, .Fld(FieldId.BIKOU).Retu, True)
 
                     ' Codes are matched as exact, case-sensitive strings. An unknown or empty code
-                    ' falls to Case Else, which leaves only S_KBN editable among the fields set
+                    ' falls to Case Else, which leaves only CHECK_MK editable among the fields set
                     ' per code.
                     Select Case wstrFUTAI_CD
                         Case "614", "684", "61D", "61F"
                             '現金、小切手、仮受金（売掛金内）、仮受金（買掛金内）
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.S_KBN).Dan, .Fld(typColName.S_KBN).Retu, True)       '消込区分
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.TEGATA_NO).Dan, .Fld(typColName.TEGATA_NO).Retu, True) '手形NO
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.SIHARAI_KIGEN).Dan, .Fld(typColName.SIHARAI_KIGEN).Retu, True) '支払期限
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.HAKOU_YMD).Dan, .Fld(typColName.HAKOU_YMD).Retu, True) '発行日
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BANKCODE).Dan, .Fld(typColName.BANKCODE).Retu, True)   '行内コード
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.NYUDEN_KIN).Dan, .Fld(typColName.NYUDEN_KIN).Retu, True) '入金額
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.END_SIHARAI_KIN).Dan, .Fld(typColName.END_SIHARAI_KIN).Retu, False) '振込時手数料
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, True)       'ﾁｪｯｸ
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, True) '手形番号
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, True) '手形期日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, True) '振日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, True)   '口座
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KIN).Dan, .Fld(FieldId.KIN).Retu, True) '金額
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, False) '仕入先
 
-                        ' NYUDEN_KIN is not set in this case or in "618", so it keeps whatever
+                        ' KIN is not set in this case or in "618", so it keeps whatever
                         ' editable state the cell already had.
                         Case "613", "610", "611", "683", "680", "681", "61W", "61X"
                             '普通預金定期預金預け内
                             '普預出金、定期元金
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.S_KBN).Dan, .Fld(typColName.S_KBN).Retu, True)       '消込区分
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.TEGATA_NO).Dan, .Fld(typColName.TEGATA_NO).Retu, True) '手形NO
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.SIHARAI_KIGEN).Dan, .Fld(typColName.SIHARAI_KIGEN).Retu, False) '支払期限
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.HAKOU_YMD).Dan, .Fld(typColName.HAKOU_YMD).Retu, False) '発行日
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BANKCODE).Dan, .Fld(typColName.BANKCODE).Retu, False)   '行内コード
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.END_SIHARAI_KIN).Dan, .Fld(typColName.END_SIHARAI_KIN).Retu, False) '振込時手数料
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, True)       'ﾁｪｯｸ
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, True) '手形番号
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, False) '手形期日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, False) '振日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, False)   '口座
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, False) '仕入先
 
                         Case "618"
                             '普通預金定期預金利息、預かり金利息(分利息) (分利息科目つくったので)
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.S_KBN).Dan, .Fld(typColName.S_KBN).Retu, True)       '消込区分
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.TEGATA_NO).Dan, .Fld(typColName.TEGATA_NO).Retu, False) '手形NO
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.SIHARAI_KIGEN).Dan, .Fld(typColName.SIHARAI_KIGEN).Retu, False) '支払期限
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.HAKOU_YMD).Dan, .Fld(typColName.HAKOU_YMD).Retu, False) '発行日
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BANKCODE).Dan, .Fld(typColName.BANKCODE).Retu, False)   '行内コード
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.END_SIHARAI_KIN).Dan, .Fld(typColName.END_SIHARAI_KIN).Retu, True) '振込時手数料
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, True)       'ﾁｪｯｸ
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, False) '手形番号
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, False) '手形期日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, False) '振日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, False)   '口座
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, True) '仕入先
 
                         Case "689"
                             '前受金
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.S_KBN).Dan, .Fld(typColName.S_KBN).Retu, False)       '消込区分
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.TEGATA_NO).Dan, .Fld(typColName.TEGATA_NO).Retu, False) '手形NO
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.SIHARAI_KIGEN).Dan, .Fld(typColName.SIHARAI_KIGEN).Retu, False) '支払期限
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.HAKOU_YMD).Dan, .Fld(typColName.HAKOU_YMD).Retu, False) '発行日
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BANKCODE).Dan, .Fld(typColName.BANKCODE).Retu, False)   '行内コード
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.NYUDEN_KIN).Dan, .Fld(typColName.NYUDEN_KIN).Retu, False) '入金額
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.END_SIHARAI_KIN).Dan, .Fld(typColName.END_SIHARAI_KIN).Retu, False) '振込時手数料
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, False)       'ﾁｪｯｸ
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, False) '手形番号
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, False) '手形期日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, False) '振日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, False)   '口座
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KIN).Dan, .Fld(FieldId.KIN).Retu, False) '金額
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, False) '仕入先
 
                             '上記以外
                         Case Else
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.S_KBN).Dan, .Fld(typColName.S_KBN).Retu, True)       '消込区分
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.TEGATA_NO).Dan, .Fld(typColName.TEGATA_NO).Retu, False) '手形NO
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.SIHARAI_KIGEN).Dan, .Fld(typColName.SIHARAI_KIGEN).Retu, False) '支払期限
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.HAKOU_YMD).Dan, .Fld(typColName.HAKOU_YMD).Retu, False) '発行日
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.BANKCODE).Dan, .Fld(typColName.BANKCODE).Retu, False)   '行内コード
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.NYUDEN_KIN).Dan, .Fld(typColName.NYUDEN_KIN).Retu, False) '入金額
-                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(typColName.END_SIHARAI_KIN).Dan, .Fld(typColName.END_SIHARAI_KIN).Retu, False) '振込時手数料
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu, True)       'ﾁｪｯｸ
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu, False) '手形番号
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu, False) '手形期日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu, False) '振日
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu, False)   '口座
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.KIN).Dan, .Fld(FieldId.KIN).Retu, False) '金額
+                            SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu, False) '仕入先
 
                     End Select
                 End If
@@ -178,7 +178,7 @@ Partial Public Class DepositEntryForm
                 ' and RowAdd on, lngMaxRow is 3 and the loop visits rows 0 and 2; rows 4 and 5 are
                 ' the add block.
                 For lngRow = 0 To (lngMaxRow - .DanSuu + 1) Step (.DanSuu)
-                    blnTorikesi = SpdComm.GetCellValue_Boolean(spd1_Main, lngRow + .Fld(typColName.TORIKESI).Dan, .Fld(typColName.TORIKESI).Retu)
+                    blnTorikesi = SpdComm.GetCellValue_Boolean(spd1_Main, lngRow + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu)
 
                     ' Cancelled details get a blank header and do not consume a number, so the
                     ' visible numbers stay consecutive.
@@ -238,11 +238,11 @@ Partial Public Class DepositEntryForm
             With m_SpdInfo
                 For wRowCnt = 0 To (wlngMaxRow - .DanSuu + 1) Step (.DanSuu)
 
-                    wBln_ToritukeData_Exist = SpdComm.GetCellValue_Boolean(spd1_Main, wRowCnt + .Fld(typColName.TORIKESI).Dan, .Fld(typColName.TORIKESI).Retu)
+                    wBln_ToritukeData_Exist = SpdComm.GetCellValue_Boolean(spd1_Main, wRowCnt + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu)
 
                     ' Cancelled details are left out of both the line count and the amount total.
                     If Not (wBln_ToritukeData_Exist) Then
-                        wDecKIN = SpdComm.GetCellValue_Decimal(spd1_Main, wRowCnt + .Fld(typColName.NYUDEN_KIN).Dan, .Fld(typColName.NYUDEN_KIN).Retu)
+                        wDecKIN = SpdComm.GetCellValue_Decimal(spd1_Main, wRowCnt + .Fld(FieldId.KIN).Dan, .Fld(FieldId.KIN).Retu)
                         With m_BdTotal
                             .LineCnt += 1
                             .AmountTotal += wDecKIN
@@ -325,8 +325,8 @@ Partial Public Class DepositEntryForm
         With m_SpdInfo
             ' Only the amount cell of the given detail is set to 0; other rows and fields are
             ' untouched.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(typColName.NYUDEN_KIN).Dan, _
-                                                    .Fld(typColName.NYUDEN_KIN).Retu, 0)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FieldId.KIN).Dan, _
+                                                    .Fld(FieldId.KIN).Retu, 0)
 
         End With
 

@@ -257,8 +257,8 @@ Partial Public Class DepositEntryForm
             m_NykOld.KousinSiji = ReceiptDataAccess.EditKind.Del        'Keyであり更新指示
 
             '同時支払相殺を含むかチェック
-            For L As Integer = 0 To m_NykOld.Bd.Count - 1
-                Dim sDenkuCd As String = m_NykOld.Bd(L).DENKU_CD
+            For L As Integer = 0 To m_NykOld.Details.Count - 1
+                Dim sDenkuCd As String = m_NykOld.Details(L).DENKU_CD
                 ' The offset-line notice only informs the user. It does not stop the delete.
                 If sDenkuCd = "618" Then
                     bHasDouji = True
@@ -516,26 +516,26 @@ Partial Public Class DepositEntryForm
                 For ExDanPos = 0 To LastRow - .DanSuu + 1 Step .DanSuu
 
                     '全項目なしなら削除する
-                    Dim AnyDataNo As Boolean = SpdComm.GetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(COL_DELCHK).Dan, .Fld(COL_DELCHK).Retu)
-                    sDataNo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, ExDanPos + .Fld(COL_KIN).Dan, .Fld(COL_KIN).Retu)
+                    Dim AnyDataNo As Boolean = SpdComm.GetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu)
+                    sDataNo = SpdComm.GetCellValue_Decimal(Me.spd1_Main, ExDanPos + .Fld(FieldId.KIN).Dan, .Fld(FieldId.KIN).Retu)
 
                     ' A record whose delete box is unticked and whose amount is zero is ticked for
                     ' deletion. Its cells to the right of the delete column are made read-only and
                     ' shaded.
                     If AnyDataNo = False AndAlso sDataNo = 0 Then
 
-                        SpdComm.SetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(COL_DELCHK).Dan, .Fld(COL_DELCHK).Retu, True, False)
+                        SpdComm.SetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu, True, False)
                         For a As Integer = ExDanPos To ExDanPos + .DanSuu - 1
-                            For c As Integer = .Fld(COL_DELCHK).Retu + 1 To .ColCnt_Dsp - 1
+                            For c As Integer = .Fld(FieldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
                                 SpdComm.SetCellState_Editable(Me.spd1_Main, a, c, False)
                             Next
                         Next
 
                         ' The checkmark column is locked separately through the cell's Locked
                         ' property.
-                        Me.spd1_Main.Cells(ExDanPos + .Fld(COL_SIRSK_CHECK_MK).Dan, .Fld(COL_SIRSK_CHECK_MK).Retu).Locked = True
+                        Me.spd1_Main.Cells(ExDanPos + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu).Locked = True
 
-                        Me.spd1_Main.Cells(ExDanPos, .Fld(COL_DELCHK).Retu + 1, ExDanPos + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = spdDeathRowBackColor
+                        Me.spd1_Main.Cells(ExDanPos, .Fld(FieldId.DelChk).Retu + 1, ExDanPos + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = spdDeathRowBackColor
 
                     End If
 
@@ -572,7 +572,7 @@ Partial Public Class DepositEntryForm
 
         Try
             PO_ErrMsg = ""
-            m_NykNew.Bd.Clear()
+            m_NykNew.Details.Clear()
 
             LastRow = Me.spd1_Main.RowCount - 1
             If m_GamenKyoka.RowAdd Then     'データ追加可ならば、末尾に空行がある筈
@@ -587,19 +587,19 @@ Partial Public Class DepositEntryForm
 
                     '-------↓シーケンス番号の保持↓-----------------------------------
 
-                    nSeq = SpdComm.GetCellValue_Integer(Me.spd1_Main, ExDanPos + .Fld(COL_MEI_SEQ).Dan, .Fld(COL_MEI_SEQ).Retu)
+                    nSeq = SpdComm.GetCellValue_Integer(Me.spd1_Main, ExDanPos + .Fld(FieldId.MEI_SEQ).Dan, .Fld(FieldId.MEI_SEQ).Retu)
 
                     If nSeq = 0 Then                    '新規行はシーケンスをクリア
                         rec.Initialize()
                     Else
                         nListNo = -1
-                        For i As Integer = 0 To m_NykOld.Bd.Count - 1
-                            If m_NykOld.Bd(i).MEI_SEQ = nSeq Then
+                        For i As Integer = 0 To m_NykOld.Details.Count - 1
+                            If m_NykOld.Details(i).MEI_SEQ = nSeq Then
                                 nListNo = i
                                 Exit For
                             End If
                         Next
-                        ' A nonzero sequence must match a line loaded into m_NykOld.Bd. Otherwise
+                        ' A nonzero sequence must match a line loaded into m_NykOld.Details. Otherwise
                         ' the whole read fails, rather than saving a line with no original to
                         ' update.
                         If nListNo = -1 Then        'なんかリストの内容がおかしい
@@ -610,12 +610,12 @@ Partial Public Class DepositEntryForm
                             ' rec is reused across iterations. Every field not read from the grid
                             ' below comes either from Initialize or from the matching original
                             ' line, so an existing line keeps its stored keys.
-                            rec = m_NykOld.Bd(nListNo)  '旧リストのシーケンスからレコードセット
+                            rec = m_NykOld.Details(nListNo)  '旧リストのシーケンスからレコードセット
                         End If
                     End If
                     '-------↑シーケンス番号の保持（ここまで）↑-----------------------------------
 
-                    rec.DelChk = SpdComm.GetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(COL_DELCHK).Dan, .Fld(COL_DELCHK).Retu)
+                    rec.DelChk = SpdComm.GetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(FieldId.DelChk).Dan, .Fld(FieldId.DelChk).Retu)
 
                     Dim c As FarPoint.Win.Spread.Cell
                     c = Me.spd1_Main.RowHeader.Cells(ExDanPos, 0)
@@ -627,11 +627,11 @@ Partial Public Class DepositEntryForm
                     End If
                     c = Nothing
 
-                    ',COL_MEI_SEQを先に読む必要ある
-                    rec.DENKU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_SRK_CD).Dan, .Fld(COL_SRK_CD).Retu)
-                    rec.DENKU_RM = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_SRK_RM).Dan, .Fld(COL_SRK_RM).Retu)
-                    rec.KOZA_CD = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_KZ_CD).Dan, .Fld(COL_KZ_CD).Retu)
-                    rec.KOZA_NM = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_KZ_NM).Dan, .Fld(COL_KZ_NM).Retu)
+                    ',FieldId.MEI_SEQを先に読む必要ある
+                    rec.DENKU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.DENKU_CD).Dan, .Fld(FieldId.DENKU_CD).Retu)
+                    rec.DENKU_RM = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.DENKU_RM).Dan, .Fld(FieldId.DENKU_RM).Retu)
+                    rec.KOZA_CD = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.KOZA_CD).Dan, .Fld(FieldId.KOZA_CD).Retu)
+                    rec.KOZA_NM = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.KOZA_NM).Dan, .Fld(FieldId.KOZA_NM).Retu)
 
                     ' An account code that is not found falls back to the first account's type. If
                     ' _bankAccounts is empty, the index throws and the Catch reports it.
@@ -640,14 +640,14 @@ Partial Public Class DepositEntryForm
                         nIdx = 0
                     End If
                     rec.KOZA_SYU = _bankAccounts(nIdx).KOZA_SYU
-                    rec.TEG_NO = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_TEG_NO).Dan, .Fld(COL_TEG_NO).Retu)
-                    rec.FUR_YMD = SpdComm.GetCellValue_Date(Me.spd1_Main, ExDanPos + .Fld(COL_FUR_YM).Dan, .Fld(COL_FUR_YM).Retu)
-                    rec.TEG_YMD = SpdComm.GetCellValue_Date(Me.spd1_Main, ExDanPos + .Fld(COL_TEG_YMD).Dan, .Fld(COL_TEG_YMD).Retu)
-                    rec.KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, ExDanPos + .Fld(COL_KIN).Dan, .Fld(COL_KIN).Retu)
-                    rec.BIKOU = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_BIKOU).Dan, .Fld(COL_BIKOU).Retu)
-                    rec.SIRSK_CD = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_SIRSK_CODE).Dan, .Fld(COL_SIRSK_CODE).Retu)
-                    rec.SIRSK_RM = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(COL_SIRSK_RM).Dan, .Fld(COL_SIRSK_RM).Retu)
-                    If SpdComm.GetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(COL_SIRSK_CHECK_MK).Dan, .Fld(COL_SIRSK_CHECK_MK).Retu) Then
+                    rec.TEG_NO = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.TEG_NO).Dan, .Fld(FieldId.TEG_NO).Retu)
+                    rec.FUR_YMD = SpdComm.GetCellValue_Date(Me.spd1_Main, ExDanPos + .Fld(FieldId.FUR_YMD).Dan, .Fld(FieldId.FUR_YMD).Retu)
+                    rec.TEG_YMD = SpdComm.GetCellValue_Date(Me.spd1_Main, ExDanPos + .Fld(FieldId.TEG_YMD).Dan, .Fld(FieldId.TEG_YMD).Retu)
+                    rec.KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, ExDanPos + .Fld(FieldId.KIN).Dan, .Fld(FieldId.KIN).Retu)
+                    rec.BIKOU = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.BIKOU).Dan, .Fld(FieldId.BIKOU).Retu)
+                    rec.SIRSK_CD = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.SIRSK_CD).Dan, .Fld(FieldId.SIRSK_CD).Retu)
+                    rec.SIRSK_RM = SpdComm.GetCellValue_String(Me.spd1_Main, ExDanPos + .Fld(FieldId.SIRSK_RM).Dan, .Fld(FieldId.SIRSK_RM).Retu)
+                    If SpdComm.GetCellValue_Boolean(Me.spd1_Main, ExDanPos + .Fld(FieldId.CHECK_MK).Dan, .Fld(FieldId.CHECK_MK).Retu) Then
                         rec.CHECK_MK = 1
                     Else
                         rec.CHECK_MK = 0
@@ -672,7 +672,7 @@ Partial Public Class DepositEntryForm
                         End If
                     End If
 
-                    m_NykNew.Bd.Add(rec)
+                    m_NykNew.Details.Add(rec)
 
                 Next
 

@@ -147,17 +147,17 @@ Partial Public Class DepositEntryForm
                 Exit Try
             End If
             '明細部チェック-----------------------------------------------------------
-            For i = 0 To m_NykNew.Bd.Count - 1
+            For i = 0 To m_NykNew.Details.Count - 1
                 DanTop = (i * m_SpdInfo.DanSuu)
 
-                If m_NykNew.Bd(i).DelChk = False Then          '削除されていないものだけ
+                If m_NykNew.Details(i).DelChk = False Then          '削除されていないものだけ
                     '伝区名間違い警告メッセージ
                     '手形+現金の伝区を選択した場合、金額をマイナスにする必要がある。
                     '伝票区分で「支払」となっているにもかかわらず、金額がマイナスになっているケースがある。
 
                     ''マスタデータ取得
                     Dim DENKU_GET_IDX As Integer
-                    DENKU_GET_IDX = FK07.FK07_GetDenkuIdx(m_Denku, m_NykNew.Bd(i).DENKU_CD)
+                    DENKU_GET_IDX = FK07.FK07_GetDenkuIdx(m_Denku, m_NykNew.Details(i).DENKU_CD)
 
                     Dim KINGAKU As Boolean                                                                  '金額
                     With m_SpdInfo.Fld(7)
@@ -168,9 +168,9 @@ Partial Public Class DepositEntryForm
 
                     ' Bill-type slip codes need an issue date and a due date. The due date must
                     ' not be before either the issue date or the deposit date.
-                    Select Case m_NykNew.Bd(i).DENKU_CD
+                    Select Case m_NykNew.Details(i).DENKU_CD
                         Case "614", genmDenkuCd_684, genmDenkuCd_61D, genmDenkuCd_61F
-                            If Trim(m_NykNew.Bd(i).FUR_YMD) = "" Then
+                            If Trim(m_NykNew.Details(i).FUR_YMD) = "" Then
                                 With m_SpdInfo.Fld(4)
                                     PO_ErrRow = DanTop + .Dan
                                     PO_ErrCol = .Retu
@@ -178,7 +178,7 @@ Partial Public Class DepositEntryForm
                                 End With
                                 Exit Try
                             End If
-                            If Trim(m_NykNew.Bd(i).TEG_YMD) = "" Then
+                            If Trim(m_NykNew.Details(i).TEG_YMD) = "" Then
                                 With m_SpdInfo.Fld(5)
                                     PO_ErrRow = DanTop + .Dan
                                     PO_ErrCol = .Retu
@@ -186,7 +186,7 @@ Partial Public Class DepositEntryForm
                                 End With
                                 Exit Try
                             End If
-                            If (m_NykNew.Bd(i).TEG_YMD < m_NykNew.Bd(i).FUR_YMD) Then
+                            If (m_NykNew.Details(i).TEG_YMD < m_NykNew.Details(i).FUR_YMD) Then
                                 With m_SpdInfo.Fld(5)
                                     PO_ErrRow = DanTop + .Dan
                                     PO_ErrCol = .Retu
@@ -194,7 +194,7 @@ Partial Public Class DepositEntryForm
                                 End With
                                 Exit Try
                             End If
-                            If (m_NykNew.Bd(i).TEG_YMD < txtDenYmd.Text) Then
+                            If (m_NykNew.Details(i).TEG_YMD < txtDenYmd.Text) Then
                                 With m_SpdInfo.Fld(5)
                                     PO_ErrRow = DanTop + .Dan
                                     PO_ErrCol = .Retu
@@ -208,7 +208,7 @@ Partial Public Class DepositEntryForm
                     '------------------------------------------------------------------------
                     '部課対応 ３１８相殺仕入先コードが未入力の場合、警告メッセージを出す
                     '------------------------------------------------------------------------
-                    If (m_Mode = MyMode.AddMulti Or m_Mode = MyMode.EditMulti) AndAlso (m_NykNew.Bd(i).DENKU_CD = genmDenkuCd_618 AndAlso gunyKAIKEI_SOFT <> 0) Then
+                    If (m_Mode = MyMode.AddMulti Or m_Mode = MyMode.EditMulti) AndAlso (m_NykNew.Details(i).DENKU_CD = genmDenkuCd_618 AndAlso gunyKAIKEI_SOFT <> 0) Then
                         ''マスタデータ取得
                         Dim tmpDenku() As FK07.gtypFK07Denku = Nothing
                         '(ALL)
@@ -222,7 +222,7 @@ Partial Public Class DepositEntryForm
                             If tmpDenku(tbl_idx).DENKU_CD = genmDenkuCd_318 Then
                                 ' The warning is skipped when the 318 code posts journal entries
                                 ' (SIWAKE_FL nonzero) or an offset supplier is given.
-                                If tmpDenku(tbl_idx).SIWAKE_FL <> 0 OrElse m_NykNew.Bd(i).SIRSK_CD.Trim <> "" Then
+                                If tmpDenku(tbl_idx).SIWAKE_FL <> 0 OrElse m_NykNew.Details(i).SIRSK_CD.Trim <> "" Then
                                     Exit For
                                 End If
 
@@ -273,13 +273,13 @@ Partial Public Class DepositEntryForm
                             Select Case m_Denku(DENKU_GET_IDX).KNG_FUGO
                                 Case 1      ' 符号が正
                                     KngFugo = "+"
-                                    If KINGAKU = True AndAlso m_NykNew.Bd(i).KIN < 0 Then IsErrFL = True
+                                    If KINGAKU = True AndAlso m_NykNew.Details(i).KIN < 0 Then IsErrFL = True
                                 Case -1     ' 符号が負
                                     KngFugo = "-"
-                                    If KINGAKU = True AndAlso m_NykNew.Bd(i).KIN > 0 Then IsErrFL = True
+                                    If KINGAKU = True AndAlso m_NykNew.Details(i).KIN > 0 Then IsErrFL = True
                                 Case Else
                                     KngFugo = "0"
-                                    If KINGAKU = True AndAlso m_NykNew.Bd(i).KIN <> 0 Then IsErrFL = True
+                                    If KINGAKU = True AndAlso m_NykNew.Details(i).KIN <> 0 Then IsErrFL = True
                             End Select
 
                         Else
@@ -291,15 +291,15 @@ Partial Public Class DepositEntryForm
                                     ' = 1 gives "+", while -1 × 1 gives "-".
                                     If CInt(m_Denku(DENKU_GET_IDX).SUR_FUGO) * m_Denku(DENKU_GET_IDX).TANKA_FUGO = 1 Then
                                         KngFugo = "+"
-                                        If KINGAKU = True AndAlso m_NykNew.Bd(i).KIN < 0 Then IsErrFL = True
+                                        If KINGAKU = True AndAlso m_NykNew.Details(i).KIN < 0 Then IsErrFL = True
                                     Else
                                         KngFugo = "-"
-                                        If KINGAKU = True AndAlso m_NykNew.Bd(i).KIN > 0 Then IsErrFL = True
+                                        If KINGAKU = True AndAlso m_NykNew.Details(i).KIN > 0 Then IsErrFL = True
                                     End If
 
                                 Case Else
                                     KngFugo = "0"
-                                    If KINGAKU = True AndAlso m_NykNew.Bd(i).KIN <> 0 Then IsErrFL = True
+                                    If KINGAKU = True AndAlso m_NykNew.Details(i).KIN <> 0 Then IsErrFL = True
                             End Select
                         End If
 
@@ -319,7 +319,7 @@ Partial Public Class DepositEntryForm
                                 vbCrLf &
                                         "   金額＝ " & KngFugo & vbCrLf &
                                         vbCrLf &
-                                        "で入力しておく必要があります。（行No＝" & m_NykNew.Bd(i).LINE_NO & "）" & vbCrLf &
+                                        "で入力しておく必要があります。（行No＝" & m_NykNew.Details(i).LINE_NO & "）" & vbCrLf &
                                         "このまま続行してもよろしいですか？",
                                              C_GAMEN_NAME, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
                                 Me.Enabled = False
@@ -340,17 +340,17 @@ Partial Public Class DepositEntryForm
                 End If
 
                 ' This runs outside the DelChk test, so a deleted 618 line also sets the flag.
-                If doujiSousai_flg = False AndAlso m_NykNew.Bd(i).DENKU_CD = genmDenkuCd_618 Then
+                If doujiSousai_flg = False AndAlso m_NykNew.Details(i).DENKU_CD = genmDenkuCd_618 Then
                     doujiSousai_flg = True
                 End If
             Next
 
             ' Advance-receipt slips check only the first line's amount, and the line-count limits
-            ' below do not apply. Bd must hold at least one line, or the indexing throws and the
+            ' below do not apply. Details must hold at least one line, or the indexing throws and the
             ' Catch returns the message.
             If m_Target.NYUDEN_SYU_FL = genmNyuShaDenSyuFl.MaeFuri Then
                 ' 前受入金の場合の金額チェック
-                If m_NykNew.Bd(0).KIN = 0 Then
+                If m_NykNew.Details(0).KIN = 0 Then
                     With m_SpdInfo.Fld(7)
                         PO_ErrRow = 0 + .Dan
                         PO_ErrCol = .Retu
@@ -373,7 +373,7 @@ Partial Public Class DepositEntryForm
                 If m_BdTotal.LineCnt > 200 Then
                     With m_SpdInfo.Fld(1)
                         ' The focus goes to the last line's row, not to the 201st line.
-                        PO_ErrRow = ((m_NykNew.Bd.Count - 1) * m_SpdInfo.DanSuu) + .Dan
+                        PO_ErrRow = ((m_NykNew.Details.Count - 1) * m_SpdInfo.DanSuu) + .Dan
                         PO_ErrCol = .Retu
                         PO_ErrMsg = "明細が" & 200 & "行を超えています。"
                     End With
@@ -429,11 +429,11 @@ Partial Public Class DepositEntryForm
                 WK_SEQ = m_NykOld.Max_MEI_SEQ
             End If
             '構造体に明細データをセット
-            For j = 0 To m_NykNew.Bd.Count - 1
+            For j = 0 To m_NykNew.Details.Count - 1
                 ' Deleted lines keep their old tax values and receive no sequence number.
-                If m_NykNew.Bd(j).DelChk = False Then   ' 削除されていないものすべて
-                    ' All changes to dBd are stored back into Bd(j) at the end of this block.
-                    dBd = m_NykNew.Bd(j)
+                If m_NykNew.Details(j).DelChk = False Then   ' 削除されていないものすべて
+                    ' All changes to dBd are stored back into Details(j) at the end of this block.
+                    dBd = m_NykNew.Details(j)
 
                     '消費税コードを伝票区分から取得----------------------------------
                     Select Case dBd.DENKU_CD
@@ -509,7 +509,7 @@ Partial Public Class DepositEntryForm
                     End If
 
 
-                    m_NykNew.Bd(j) = dBd
+                    m_NykNew.Details(j) = dBd
 
                 End If
             Next

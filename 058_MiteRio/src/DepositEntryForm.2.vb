@@ -476,7 +476,7 @@ Partial Public Class DepositEntryForm
         ' In these modes an enabled F5 is read as unsaved input. Disabling F5 after saving or
         ' clearing is what lets the form close without asking.
         Select Case m_Mode
-            Case MyMode.EditMulti, MyMode.Delete_2
+            Case MyMode.EditMulti, MyMode.DeleteMulti
                 If Me.btnF5.Enabled = False Then
                     Exit Select
                 Else

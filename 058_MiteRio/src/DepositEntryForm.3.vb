@@ -106,7 +106,7 @@ Partial Public Class DepositEntryForm
 
     '伝票No[KeyDown]
     Private Sub txtDenNo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtDenNo.KeyDown
-        Dim dt As New List(Of FK03Nyk.gtypFK03Nyk)()
+        Dim dt As New List(Of FK03Nyk.ReceiptRecord)()
         Dim nRtn As Integer
 
         Select Case e.KeyCode
@@ -336,7 +336,7 @@ Partial Public Class DepositEntryForm
                         'マスタ検索画面の呼出し
                         FK02.gusrFK02_TokskCdTop = BfTokskCd
                         If FK02.FK02_Search_Seqsk(txtTokskCd.Text, True _
-                        , FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 _
+                        , FK02.FK02Siyokbn.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 _
                         AndAlso GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
 
                             '参照された得意先コードを設定
@@ -374,7 +374,7 @@ Partial Public Class DepositEntryForm
                 FK02.gusrFK02_TokskCdTop = BfTokskCd
                 ' A nonzero return leaves the field and the add-mode controls unchanged.
                 If FK02.FK02_Search_Seqsk(txtTokskCd.Text, True _
-                , FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) <> 0 Then Exit Sub
+                , FK02.FK02Siyokbn.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) <> 0 Then Exit Sub
 
                 If GetTokskStruct(FK02.gusrFK02_Seqsk.TOKSK_CD, MstDef.defFindSiyoKbn.All) = 0 Then
 
@@ -603,7 +603,7 @@ Partial Public Class DepositEntryForm
                 e.Handled = True
 
                 If FK02.FK02_Search_Tanto(txtTanCd.Text, True _
-                                    , FK02.SirskUseKind.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then
+                                    , FK02.FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) <> 0 Then
                     Exit Sub
                 End If
 
@@ -647,7 +647,7 @@ Partial Public Class DepositEntryForm
 
             ' Unlike the Space/F4 search, this runs without the search window and without the
             ' business-unit code.
-            If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.SirskUseKind.SiyoOn, "", "") = 0 Then
+            If FK02.FK02_Search_Tanto(txtTanCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "") = 0 Then
                 'コードのGotFocus用の設定
                 '受け取り
                 m_Tanto = FK02.gusrFK02_Tanto

@@ -207,7 +207,7 @@ Partial Public Class DepositEntryForm
                         End With
                         ' A return value of 0 means a supplier was chosen. On any other result,
                         ' the cell keeps its current content.
-                        If FK02.FK02_Search_Sirsk(val, True, FK02.SirskUseKind.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 Then
+                        If FK02.FK02_Search_Sirsk(val, True, FK02.FK02Siyokbn.SiyoOnTeisi, m_sKnskInitJigyouCd, 0, 0) = 0 Then
                             '選択された...
                             m_MeisaiInput_Sirsk = FK02.gusrFK02_Sirsk
 

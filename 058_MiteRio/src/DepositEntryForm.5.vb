@@ -93,7 +93,7 @@ Partial Public Class DepositEntryForm
 
             With m_SpdInfo
                 ' Each record spans two sheet rows, and Dan chooses the upper (0) or lower (1)
-                ' one. Fields that share a Retu, such as DEN_BNR_CD and KIN at column 5, sit
+                ' one. Fields that share a Retu, such as KOZA_SYU_NM and KIN at column 5, sit
                 ' stacked in one column.
                 .DanSuu = 2
                 .ColCnt_Dsp = 0
@@ -120,8 +120,8 @@ Partial Public Class DepositEntryForm
 
                         Select Case fld_Idx
 
-                            Case FieldId.MARU_BTN
-                                '丸ボタン
+                            Case FieldId.DelChk
+                                '削除チェックボックス
                                 .Retu = 0
                                 .Dan = 0
                                 .RowSpan = 2
@@ -129,16 +129,16 @@ Partial Public Class DepositEntryForm
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
 
-                            Case FieldId.DENKU_CD
-                                '電区CD
+                            Case FieldId.DENKU_RM
+                                '電区（略称）
                                 .Retu = 1
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case FieldId.KOZA_NO
-                                '口座№
+                            Case FieldId.KOZA_NM
+                                '口座名
                                 .Retu = 2
                                 .Dan = 0
                                 .ColSpan = 3
@@ -167,7 +167,7 @@ Partial Public Class DepositEntryForm
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
 
-                            Case FieldId.DEN_BNR_CD
+                            Case FieldId.KOZA_SYU_NM
                                 .Retu = 5
                                 .Dan = 0
                                 .IsSkip = True
@@ -190,8 +190,8 @@ Partial Public Class DepositEntryForm
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case FieldId.SIRSK_CD
-                                '仕訳CD
+                            Case FieldId.SIRSK_RM
+                                '仕入先略称
                                 .Retu = 6
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
@@ -214,7 +214,7 @@ Partial Public Class DepositEntryForm
                                 Exit Try
                         End Select
 
-                        ' ColCnt_Dsp becomes the furthest column any shown field reaches. KOZA_NO
+                        ' ColCnt_Dsp becomes the furthest column any shown field reaches. KOZA_NM
                         ' at Retu 2 with ColSpan 3 covers columns 2 to 4. ColCnt_All is raised
                         ' together with it so that it never falls below ColCnt_Dsp before the
                         ' hidden fields are placed.
@@ -253,19 +253,19 @@ Partial Public Class DepositEntryForm
                         .CanEditAsNewRow = False
 
                         Select Case fld_Idx
-                            Case FieldId.KHN_DEN_SEQ
+                            Case FieldId.MEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FieldId.DATA_KBN
+                            Case FieldId.DENKU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FieldId.SYR_NO
+                            Case FieldId.KOZA_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FieldId.TOROKU_NO
+                            Case FieldId.SIRSK_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
@@ -441,10 +441,10 @@ Partial Public Class DepositEntryForm
                             txtTekiNm2.TabStop = False    '摘要名２
 
                         Case "DENKU_CD"
-                            m_SpdInfo.Fld(FieldId.DENKU_CD).IsSkip = True
+                            m_SpdInfo.Fld(FieldId.DENKU_RM).IsSkip = True
 
                         Case "KOZA_NO"
-                            m_SpdInfo.Fld(FieldId.KOZA_NO).IsSkip = True
+                            m_SpdInfo.Fld(FieldId.KOZA_NM).IsSkip = True
 
                         Case "TEG_NO"
                             m_SpdInfo.Fld(FieldId.TEG_NO).IsSkip = True
@@ -462,7 +462,7 @@ Partial Public Class DepositEntryForm
                             m_SpdInfo.Fld(FieldId.BIKOU).IsSkip = True
 
                         Case "SIRSK_CD"
-                            m_SpdInfo.Fld(FieldId.SIRSK_CD).IsSkip = True
+                            m_SpdInfo.Fld(FieldId.SIRSK_RM).IsSkip = True
 
                         Case "CHECK_MK"
                             'ﾁｪｯｸ

@@ -606,16 +606,16 @@ Partial Public Class DepositEntryForm
             'Bd退避エリアにデフォルトの行を作成
             Select Case m_Target.NYUDEN_SYU_FL
                 Case FKDef.genmNyuShaDenSyuFl.MaeFuri
-                    wErr = SetBdLstForAddMode_MaeFuri(m_NykNew.Bd, wErrMsg)
+                    wErr = SetBdLstForAddMode_MaeFuri(m_NykNew.Details, wErrMsg)
                 Case Else
-                    wErr = SetBdLstForAddMode(m_NykNew.Bd, wErrMsg)
+                    wErr = SetBdLstForAddMode(m_NykNew.Details, wErrMsg)
             End Select
             If wErr <> 0 Then
                 Exit Sub
             End If
 
             'Bd退避エリアの情報を画面へ設定
-            wErr = SetSpdFromList(m_NykNew.Bd, wErrMsg, False)
+            wErr = SetSpdFromList(m_NykNew.Details, wErrMsg, False)
             If wErr <> 0 Then
                 Exit Sub
             End If
@@ -716,7 +716,7 @@ Partial Public Class DepositEntryForm
             End If
 
             'Bd退避エリアの情報を画面へ設定
-            If SetSpdFromList(m_NykNew.Bd, wErrMsg, False) <> 0 Then
+            If SetSpdFromList(m_NykNew.Details, wErrMsg, False) <> 0 Then
                 Exit Sub
             End If
 

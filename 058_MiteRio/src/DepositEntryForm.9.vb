@@ -204,7 +204,7 @@ Partial Public Class DepositEntryForm
             'BD
             '
 
-            iRtn = Me.SetSpdFromList(Me.m_NykNew.Bd, sErrMsg, False)
+            iRtn = Me.SetSpdFromList(Me.m_NykNew.Details, sErrMsg, False)
             If iRtn <> 0 Then
                 Exit Sub
             End If
@@ -400,7 +400,7 @@ Partial Public Class DepositEntryForm
                 '-----------------------------------------------------------------------
                 '　スプレッド追加データ表示
                 '-----------------------------------------------------------------------
-                If Me.SetSpdFromList(.Bd, sErrMsg, False) <> 0 Then
+                If Me.SetSpdFromList(.Details, sErrMsg, False) <> 0 Then
                     Exit Sub
                 End If
 
@@ -561,7 +561,7 @@ Partial Public Class DepositEntryForm
                 '-----------------------------------------------------------------------
                 '　スプレッドデータ表示
                 '-----------------------------------------------------------------------
-                If SetSpdFromList(.Bd, sErrMsg, True) <> 0 Then
+                If SetSpdFromList(.Details, sErrMsg, True) <> 0 Then
                     Exit Sub
 
                 End If
@@ -665,7 +665,7 @@ Partial Public Class DepositEntryForm
             txtSimeYmd.Modified = False
 
             ' A negative search result returns -255 with PO_ErrMsg still empty.
-            If FK02.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, FK02.SirskUseKind.SiyoAll, "", "") < 0 Then
+            If FK02.FK02_Search_Tanto(PI_HdNew.TAN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "") < 0 Then
                 Return iRtn
             End If
             ' The search result comes back through the shared gusrFK02_Tanto, so it is copied

@@ -125,7 +125,7 @@ Partial Public Class DepositEntryForm
     Private m_Denku() As gtypFK07Denku
     Private m_nInitDenkuIdx As Integer
     '口座グリッド更新用
-    Private _bankAccounts() As CLS_M24_Koza.gtypKoza
+    Private _bankAccounts() As FK07.gtypFK07Koza
     '備考グリッド更新用
     Private m_Bikou() As gtypFK07Bikou
     Private m_MeisaiInput_Koza As gtypKoza_Rec

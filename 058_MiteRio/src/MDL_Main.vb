@@ -8,6 +8,19 @@ Module MDL_Main
     Public Const C_MSGBOX_TITLE As String = "入金入力"
     Public Const C_PG_ID As String = "D71"
 
+    '伝区コード
+    Public Const genmDenkuCd_318 As String = "318"
+    Public Const genmDenkuCd_611 As String = "611"
+    Public Const genmDenkuCd_617 As String = "617"
+    Public Const genmDenkuCd_618 As String = "618"
+    Public Const genmDenkuCd_61D As String = "61D"
+    Public Const genmDenkuCd_61F As String = "61F"
+    Public Const genmDenkuCd_61Y As String = "61Y"
+    Public Const genmDenkuCd_61Z As String = "61Z"
+    Public Const genmDenkuCd_681 As String = "681"
+    Public Const genmDenkuCd_684 As String = "684"
+    Public Const genmDenkuCd_687 As String = "687"
+
 #End Region
 
 #Region "変数定義"

@@ -581,7 +581,7 @@ Partial Class ReceiptSelectForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = FK02.SirskUseKind.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 9

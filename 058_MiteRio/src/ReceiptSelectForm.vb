@@ -969,7 +969,7 @@ Public Class ReceiptSelectForm
             ' partly filled while IsOkClick stays unset.
             g_UriDenSelect.SelLst.Clear()
 
-            With (g_UriDenSelect)
+            With g_UriDenSelect
                 .UriYmd_Fr = txtDenYmd_Fr.Text
                 .UriYmd_To = txtDenYmd_To.Text
                 .UriTanCd = txtTanCd.Text

@@ -8,10 +8,10 @@ Partial Public Class FRM_D81_001
                 ByVal PI_SirskCd As String,
                 ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim Ret As Integer
 
-        Dim wNykData As New CLS_D71_Nyk.gtypNykHd
+        Dim wNykData As New ReceiptDataAccess.ReceiptHeader
 
         Try
             PO_ErrMsg = ""
@@ -29,9 +29,9 @@ Partial Public Class FRM_D81_001
             '支払い先の仕入先データを読み込み、構造体に格納
             Ret = GetSirskStruct(PI_SirskCd, MstDef.defFindSiyoKbn.All)
             ' Every later step reads m_Sirsk, so nothing continues unless this load succeeds.
-            If Ret <> FKDef.RTN_OK Then
-                If Ret = FKDef.RTN_OK_NO_RECORD Then
-                    RtnCD = FKDef.RTN_OK_NO_RECORD
+            If Ret <> FK01.RTN_OK Then
+                If Ret = Com01Def.Com01Err.Inv Then
+                    RtnCD = Com01Def.Com01Err.Inv
                     PO_ErrMsg = "システムエラーです。" & vbNewLine &
                                 "この仕入先のマスタデータが削除されています。"
                 End If
@@ -46,13 +46,13 @@ Partial Public Class FRM_D81_001
                 Me.txtSirskCd.Text = Trim(.CD)
                 txtSirskCd.Modified = False
                 Me.lblSirskNm.Text = Trim(m_Sirsk.NM1) & " " & Trim(m_Sirsk.NM2)
-                If .SIYO_KBN = MstDef.defCom03SiyoKbn.Siyosinai Then
+                If .SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff Then
                     '使用区分が「使用しない」の場合
                     MessageBox.Show(
                         "入力された支払先は使用区分が「使用しない」に設定されているため、新規伝票を作成できません。" & vbNewLine &
                         "新規伝票を作成するには、仕入先登録で使用区分を変更して下さい。", C_GAMEN_NAME,
                         MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    ' Returns RTN_SYSTEMERROR with PO_ErrMsg left empty, because the reason has
+                    ' Returns RTN_ERR with PO_ErrMsg left empty, because the reason has
                     ' already been shown in the message box; callers must not show an empty error
                     ' text on this path.
                     Exit Try
@@ -80,9 +80,9 @@ Partial Public Class FRM_D81_001
             '    入金データ構造体に読み込み
             '------------------------------------
             Ret = m_clsNyk.GetOneDenpyo(PI_NykDataNo, wNykData, PO_ErrMsg, False)
-            If Ret <> FKDef.RTN_OK Then
-                If Ret = FKDef.RTN_OK_NO_RECORD Then
-                    RtnCD = FKDef.RTN_OK_NO_RECORD
+            If Ret <> FK01.RTN_OK Then
+                If Ret = Com01Def.Com01Err.Inv Then
+                    RtnCD = Com01Def.Com01Err.Inv
                     PO_ErrMsg = "入金データ登録後に同時相殺処理をするまでの間に、他端末もしくは自端末で" & vbNewLine &
                                 "当該の入金データが削除されました。"
                 End If
@@ -95,16 +95,16 @@ Partial Public Class FRM_D81_001
 
             'この時点でm_Sirskは仕入先コードがPI_SirskCdと一致するレコードを指している
             Ret = MakeShaData_From_NykData(wNykData, m_ShaNew, PO_ErrMsg, PI_SirskCd)
-            If Ret <> FKDef.RTN_OK Then
-                If Ret = FKDef.RTN_OK_NO_RECORD Then
-                    RtnCD = FKDef.RTN_OK_NO_RECORD
+            If Ret <> FK01.RTN_OK Then
+                If Ret = Com01Def.Com01Err.Inv Then
+                    RtnCD = Com01Def.Com01Err.Inv
                     PO_ErrMsg = "入金データ登録後に同時相殺処理をするまでの間に、他端末もしくは自端末で" & vbNewLine &
                                 "仕入先コード＝ " & PI_SirskCd & " の入金明細が全て削除されました。"
                 End If
                 Exit Try
             End If
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             ' Frame 0 is this method, so the message ends with its class and method name.
@@ -124,7 +124,7 @@ Partial Public Class FRM_D81_001
     Private Function Read_D36_SIR_KESI(ByVal PI_ShaDataNo As Integer,
                                         ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim CC As Com01Def.Com01Err
 
         Dim wSb As New Text.StringBuilder
@@ -177,7 +177,7 @@ Partial Public Class FRM_D81_001
             ElseIf CC = Com01Def.Com01Err.Inv Then
                 ' Com01Err.Inv is returned as no record, while other failures return system error
                 ' with a message.
-                RtnCD = FKDef.RTN_OK_NO_RECORD
+                RtnCD = Com01Def.Com01Err.Inv
                 Exit Try
 
             Else
@@ -208,7 +208,7 @@ Partial Public Class FRM_D81_001
 
             Next
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -341,12 +341,12 @@ Partial Public Class FRM_D81_001
     '　PO_ShaData : 支払データ構造体
     '　PI_SirskCd : 支払先コード
     '-----------------------------------------------------------------------------------------------
-    Private Function MakeShaData_From_NykData(ByRef PI_NykData As CLS_D71_Nyk.gtypNykHd,
+    Private Function MakeShaData_From_NykData(ByRef PI_NykData As ReceiptDataAccess.ReceiptHeader,
                                               ByRef PO_ShaData As CLS_D81_Sha.gtypShaHd,
                                               ByRef PO_ErrMsg As String,
                                               Optional ByVal PI_SirskCd As String = "") As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim wSha As New CLS_D81_Sha.gtypShaBd
         Dim wLineNo As Integer = 0
 
@@ -394,13 +394,13 @@ Partial Public Class FRM_D81_001
 
             With PI_NykData
 
-                For i As Integer = 0 To .Bd.Count - 1
+                For i As Integer = 0 To .Details.Count - 1
 
                     ' Only receipt lines with DENKU_CD "618" for this supplier become payment
                     ' lines, and each becomes DENKU_CD "318"; the line's own supplier code is
                     ' compared untrimmed, and the default "" matches only lines with an empty
                     ' code.
-                    If .Bd(i).DENKU_CD = "618" AndAlso .Bd(i).SIRSK_CD = PI_SirskCd Then
+                    If .Details(i).DENKU_CD = "618" AndAlso .Details(i).SIRSK_CD = PI_SirskCd Then
 
                         wLineNo = wLineNo + 1
 
@@ -419,8 +419,8 @@ Partial Public Class FRM_D81_001
                         End If
 
                         wSha.DENKU_RM = m_DenkuSha(wIdx).DENKU_RM
-                        wSha.KIN = .Bd(i).KIN
-                        wSha.BIKOU = .Bd(i).BIKOU
+                        wSha.KIN = .Details(i).KIN
+                        wSha.BIKOU = .Details(i).BIKOU
                         ' Every line takes the customer from the receipt header.
                         wSha.TOKSK_CD = .TOKSK_CD.Trim
                         wSha.TOKSK_RM = .TOKSK_RM.Trim
@@ -436,11 +436,11 @@ Partial Public Class FRM_D81_001
             ' No matching line means nothing to pay this supplier, which the caller reports as the
             ' receipt lines having been deleted.
             If PO_ShaData.Bd.Count = 0 Then
-                RtnCD = FKDef.RTN_OK_NO_RECORD
+                RtnCD = Com01Def.Com01Err.Inv
                 Exit Try
             End If
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -460,7 +460,7 @@ Partial Public Class FRM_D81_001
     '-------------------------------------------------------
     Private Function ReplaceHdFields_ForSirskChanging(ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim MadoSimeYmd As String = ""
 
         Try
@@ -476,7 +476,7 @@ Partial Public Class FRM_D81_001
 
                 Dim RtnCode As Integer = FK01.FK01_CalcSimeYmd(.DEN_YMD, m_Sirsk.SIME_TYPE, m_SimeYmdChkArgs.SIME_YMD, m_SimeYmdChkArgs.KET_MD, MadoSimeYmd)
                 ' If the close date cannot be computed, the previous SIME_YMD is kept.
-                If RtnCode = FKDef.RTN_OK Then
+                If RtnCode = FK01.RTN_OK Then
                     .SIME_YMD = MadoSimeYmd
                 End If
 
@@ -490,7 +490,7 @@ Partial Public Class FRM_D81_001
 
                 Select Case FK02.FK02_Search_Tanto(.TAN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "")
 
-                    Case Is < FKDef.RTN_OK
+                    Case Is < FK01.RTN_OK
                         ' Leaves RtnCD as system error and does not touch PO_ErrMsg, and the
                         ' supplier and close-date fields already written stay changed.
                         Exit Try
@@ -520,7 +520,7 @@ Partial Public Class FRM_D81_001
 
             End With
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -540,7 +540,7 @@ Partial Public Class FRM_D81_001
     Private Function ClearMeiSeqInBdList_ForCopyAdd(ByVal PI_SirskChanging As Boolean, _
                                                     ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim wSha As New CLS_D81_Sha.gtypShaBd
 
         Try
@@ -584,7 +584,7 @@ Partial Public Class FRM_D81_001
 
             Next
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -612,7 +612,7 @@ Partial Public Class FRM_D81_001
                                           ByRef PO_ErrMsg As String,
                                           Optional ByVal PI_JogaiShaDataNo As Integer = 0) As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim CC As Com01Def.Com01Err
 
         Dim wSb As New Text.StringBuilder
@@ -672,7 +672,7 @@ Partial Public Class FRM_D81_001
 
             ElseIf CC = Com01Def.Com01Err.Inv Then
                 ' Com01Err.Inv is taken as an empty result and returns OK with PO_Kin at 0.
-                RtnCD = FKDef.RTN_OK
+                RtnCD = FK01.RTN_OK
                 Exit Try
 
             Else
@@ -686,7 +686,7 @@ Partial Public Class FRM_D81_001
                 PO_Kin = CDec(.Item("TOTAL")) * -1
             End With
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -720,7 +720,7 @@ Partial Public Class FRM_D81_001
                                         ByRef PO_Kin As Decimal,
                                         ByRef PO_ErrMsg As String) As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim CC As Com01Def.Com01Err
 
         Dim wSb As New Text.StringBuilder
@@ -756,7 +756,7 @@ Partial Public Class FRM_D81_001
 
             ElseIf CC = Com01Def.Com01Err.Inv Then
                 ' Com01Err.Inv returns OK with PO_Kin at 0.
-                RtnCD = FKDef.RTN_OK
+                RtnCD = FK01.RTN_OK
                 Exit Try
 
             Else
@@ -768,7 +768,7 @@ Partial Public Class FRM_D81_001
                 PO_Kin = CDec(.Item("KAISYU_KIN"))
             End With
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -799,7 +799,7 @@ Partial Public Class FRM_D81_001
     Private Function ShowSansyoForDenNo(ByVal PI_DataLst As List(Of CLS_D81_Sha.gtypShaHd),
                                          ByRef PO_SelIdx As Integer) As Integer
 
-        Dim RtnCD As Integer = FKDef.RTN_SYSTEMERROR
+        Dim RtnCD As Integer = FK01.RTN_ERR
         Dim wErrMsg As String = ""
         Dim wColStyles As New FK05.gtypFK05ColStyles
         Dim wDataLst As New List(Of FK05.gtypFK05Data)
@@ -899,9 +899,9 @@ Partial Public Class FRM_D81_001
 
             ' A cancelled or failed lookup returns system error and PO_SelIdx must then not be
             ' used.
-            If FK05.ShowSansyo(Me, "伝票No", wColStyles, wDataLst, PO_SelIdx) <> FKDef.RTN_OK Then Exit Try
+            If FK05.ShowSansyo(Me, "伝票No", wColStyles, wDataLst, PO_SelIdx) <> FK01.RTN_OK Then Exit Try
 
-            RtnCD = FKDef.RTN_OK
+            RtnCD = FK01.RTN_OK
 
         Catch ex As Exception
             Dim currentMethod As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)

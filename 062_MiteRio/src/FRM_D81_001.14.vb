@@ -8,6 +8,8 @@ Partial Public Class FRM_D81_001
 
 #Region "定数宣言エリア"
     '画面名
+    '合計額オーバーフロー（保存不可）
+    Private Const C_ERR_MAXOVER As Integer = -100
 #End Region
 
 #Region "変数定義エリア"
@@ -51,54 +53,54 @@ Partial Public Class FRM_D81_001
 
                 Dim strZeiKbn As String
 
-                With .Fld(F.ZEI_KBN)
+                With .Fld(fldId.DENKU_CD)
                     strZeiKbn = GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
-                ' In the simultaneous-offset first row only the account code and remarks stay
-                ' editable. All amount, code and slip fields are locked, and the tax category read
+                ' In the simultaneous-offset first row only the remarks and the mark stay
+                ' editable. All amount, code and bill fields are locked, and the slip category read
                 ' above is not used.
                 If PI_IsDoujiSousai = True Then
                     '同時相殺(その他支払1行目)
 
-                    With .Fld(F.SHAKEN_MNT_CD)
+                    With .Fld(fldId.DENKU_RM)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.TAISYOGAI_MNT_CD)
+                    With .Fld(fldId.KOZA_NM)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.DENP_NO)
+                    With .Fld(fldId.TEG_NO)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.SHAKEN_SHIMECD)
+                    With .Fld(fldId.FUR_YMD)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.TAIS_SHIMECD)
+                    With .Fld(fldId.TEG_YMD)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.SHOHIN_KIN)
+                    With .Fld(fldId.KIN)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.SHOHIN_ZEI_KIN)
+                    With .Fld(fldId.MIHA_KIN)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.KMK_CD)
+                    With .Fld(fldId.BIKOU)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
 
-                    With .Fld(F.ZEI_KIN)
+                    With .Fld(fldId.TOKSK_RM)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                     End With
 
-                    With .Fld(F.BIKO)
-                        ' Remarks are unlocked directly on the cell and also marked editable.
+                    With .Fld(fldId.CHECK_MK)
+                        ' The mark is unlocked directly on the cell and also marked editable.
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
@@ -107,13 +109,13 @@ Partial Public Class FRM_D81_001
 
                     'その他支払複数行対応(2行目以降と同時相殺(その他支払追加行))
 
-                    With .Fld(F.SHOHIN_KIN)
+                    With .Fld(fldId.KIN)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
 
-                    With .Fld(F.SHOHIN_ZEI_KIN)
-                        ' Category 311 locks the tax amount even though it is otherwise handled
-                        ' like the other tax-exclusive codes.
+                    With .Fld(fldId.MIHA_KIN)
+                        ' Category 311 locks the unpaid amount even though it is otherwise handled
+                        ' like the other account codes.
                         If strZeiKbn = "311" Then
                             SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                         Else
@@ -121,147 +123,147 @@ Partial Public Class FRM_D81_001
                         End If
                     End With
 
-                    With .Fld(F.KMK_CD)
+                    With .Fld(fldId.BIKOU)
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
 
-                    With .Fld(F.BIKO)
+                    With .Fld(fldId.CHECK_MK)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False
                         SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                     End With
 
-                    ' The reference fields and the separate tax amount are opened by tax category.
-                    ' Only 318 lets the tax amount be typed, and only 314 and 384 unlock the slip
-                    ' number and the two closing codes.
+                    ' The account, bill and offset-customer fields are opened by slip category.
+                    ' Only 318 lets the offset customer be chosen, and only 314 and 384 unlock the
+                    ' bill number and the two bill dates.
                     Select Case strZeiKbn
                         Case "314", "384"
-                            '消費税
-                            With .Fld(F.SHAKEN_MNT_CD)
+                            '手形
+                            With .Fld(fldId.DENKU_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.TAISYOGAI_MNT_CD)
+                            With .Fld(fldId.KOZA_NM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.DENP_NO)
+                            With .Fld(fldId.TEG_NO)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.SHAKEN_SHIMECD)
+                            With .Fld(fldId.FUR_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.TAIS_SHIMECD)
+                            With .Fld(fldId.TEG_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.ZEI_KIN)
+                            With .Fld(fldId.TOKSK_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
                         Case "313", "310", "311", "383", "380", "381"
-                            '税抜
-                            With .Fld(F.SHAKEN_MNT_CD)
+                            '口座
+                            With .Fld(fldId.DENKU_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.TAISYOGAI_MNT_CD)
+                            With .Fld(fldId.KOZA_NM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.DENP_NO)
+                            With .Fld(fldId.TEG_NO)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.SHAKEN_SHIMECD)
+                            With .Fld(fldId.FUR_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.TAIS_SHIMECD)
+                            With .Fld(fldId.TEG_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.ZEI_KIN)
+                            With .Fld(fldId.TOKSK_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
                         Case "318"
-                            '非課税
-                            With .Fld(F.SHAKEN_MNT_CD)
+                            '相殺
+                            With .Fld(fldId.DENKU_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.TAISYOGAI_MNT_CD)
+                            With .Fld(fldId.KOZA_NM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.DENP_NO)
+                            With .Fld(fldId.TEG_NO)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.SHAKEN_SHIMECD)
+                            With .Fld(fldId.FUR_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.TAIS_SHIMECD)
+                            With .Fld(fldId.TEG_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.ZEI_KIN)
+                            With .Fld(fldId.TOKSK_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
                         Case "389"
                             '対象外
-                            With .Fld(F.SHAKEN_MNT_CD)
+                            With .Fld(fldId.DENKU_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.TAISYOGAI_MNT_CD)
+                            With .Fld(fldId.KOZA_NM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.DENP_NO)
+                            With .Fld(fldId.TEG_NO)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.SHAKEN_SHIMECD)
+                            With .Fld(fldId.FUR_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.TAIS_SHIMECD)
+                            With .Fld(fldId.TEG_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.ZEI_KIN)
+                            With .Fld(fldId.TOKSK_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                        ' Unknown categories get the same layout as 318, except that the tax
-                        ' amount stays locked.
+                        ' Unknown categories get the same layout as 318, except that the offset
+                        ' customer stays locked.
                         Case Else
-                            With .Fld(F.SHAKEN_MNT_CD)
+                            With .Fld(fldId.DENKU_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, True)
                             End With
 
-                            With .Fld(F.TAISYOGAI_MNT_CD)
+                            With .Fld(fldId.KOZA_NM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.DENP_NO)
+                            With .Fld(fldId.TEG_NO)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.SHAKEN_SHIMECD)
+                            With .Fld(fldId.FUR_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.TAIS_SHIMECD)
+                            With .Fld(fldId.TEG_YMD)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
-                            With .Fld(F.ZEI_KIN)
+                            With .Fld(fldId.TOKSK_RM)
                                 SetCellState_Editable(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                             End With
 
@@ -310,7 +312,7 @@ Partial Public Class FRM_D81_001
 
                     ' Rows marked for deletion get a blank header and use no number, so the
                     ' remaining rows stay numbered 1, 2, 3 with no gaps.
-                    If GetCellValue_Boolean(spd1_Main, intTarget_CurRow + .Fld(F.DEL_CHK).Dan, .Fld(F.DEL_CHK).Retu) = True Then
+                    If GetCellValue_Boolean(spd1_Main, intTarget_CurRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                         '欄外に行数を入力
                         spd1_Main.RowHeader.Cells(intTarget_CurRow, 0).Value = ""
                     Else
@@ -369,13 +371,13 @@ Partial Public Class FRM_D81_001
                 ' 2 and 4, leaving rows 6 and 7 as the add row.
                 For intTarget_CurRow = 0 To intBottom - m_SpdInfo.DanSuu + 1 Step m_SpdInfo.DanSuu
 
-                    If GetCellValue_Boolean(spd1_Main, intTarget_CurRow + .Fld(F.DEL_CHK).Dan, .Fld(F.DEL_CHK).Retu) = True Then
+                    If GetCellValue_Boolean(spd1_Main, intTarget_CurRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                         Continue For
                     End If
 
-                    strWk = GetCellValue_String(spd1_Main, intTarget_CurRow + .Fld(F.ZEI_KBN).Dan, .Fld(F.ZEI_KBN).Retu)
-                    decShohinKin = GetCellValue_Decimal(spd1_Main, intTarget_CurRow + .Fld(F.SHOHIN_KIN).Dan, .Fld(F.SHOHIN_KIN).Retu)
-                    decMihaKin = GetCellValue_Decimal(spd1_Main, intTarget_CurRow + .Fld(F.SHOHIN_ZEI_KIN).Dan, .Fld(F.SHOHIN_ZEI_KIN).Retu)
+                    strWk = GetCellValue_String(spd1_Main, intTarget_CurRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    decShohinKin = GetCellValue_Decimal(spd1_Main, intTarget_CurRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
+                    decMihaKin = GetCellValue_Decimal(spd1_Main, intTarget_CurRow + .Fld(fldId.MIHA_KIN).Dan, .Fld(fldId.MIHA_KIN).Retu)
 
                     With m_BdTotal
                         .LineCnt += 1
@@ -409,7 +411,7 @@ Partial Public Class FRM_D81_001
                 If blnJudge = True Then
                     RefreshTotal = C_ERR_MAXOVER
                 Else
-                    RefreshTotal = C_NORMAL_CLOSE
+                    RefreshTotal = C_OK
                 End If
             End With
 
@@ -450,11 +452,11 @@ Partial Public Class FRM_D81_001
 
             '商品金額
             '消費税額
-            With .Fld(F.SHOHIN_KIN)
+            With .Fld(fldId.KIN)
                 SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, Decimal.Zero, False)
             End With
 
-            With .Fld(F.SHOHIN_ZEI_KIN)
+            With .Fld(fldId.MIHA_KIN)
                 SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, Decimal.Zero, False)
             End With
 
@@ -508,29 +510,29 @@ Partial Public Class FRM_D81_001
 
             '自動行削除が必要ならば、実行する
             If PI_IsDoujiSousai = False AndAlso m_Target.SHADEN_SYU_FL <> genmNyuShaDenSyuFl.MaeFuri Then
-                If SpdAutoDelChk(strErrAt) <> C_NORMAL_CLOSE Then
+                If SpdAutoDelChk(strErrAt) <> C_OK Then
                     Exit Sub
                 End If
             End If
 
             'SPD→リスト、ヘッダー見出し→スキーマは変更されたかもしれないのでエラーチェック前に
             'さっさと保存しておく
-            If ReadSpdToList(strErrAt) <> C_NORMAL_CLOSE Then
+            If ReadSpdToList(strErrAt) <> C_OK Then
                 Exit Sub
             End If
 
             'エラーチェック
             If ErrCheck_2(objNextFocusCtl, intNextFocusRow, _
-                          intNextFocusCol, strErrAt) <> C_NORMAL_CLOSE Then
+                          intNextFocusCol, strErrAt) <> C_OK Then
                 Exit Sub
             End If
 
             'ヘッダー見出し→ＢＤスキーマに保存する
-            If ReadHdControlsToStruct(strErrAt) <> C_NORMAL_CLOSE Then
+            If ReadHdControlsToStruct(strErrAt) <> C_OK Then
                 Exit Sub
             End If
 
-            If UpdateBdList(strErrAt) <> C_NORMAL_CLOSE Then
+            If UpdateBdList(strErrAt) <> C_OK Then
                 Exit Sub
             End If
 

@@ -13,9 +13,9 @@ Partial Public Class FRM_D81_001
             ' so the form is shown, enabled and focused in every case.
             If m_BgKousin.TaskType = bgKousinType.DataInsert_DoujiSousai Then Exit Try
 
-            ' Only OK and NG results change mode. Any other result goes straight to Finally.
+            ' Only OK and Warikomi results change mode. Any other result goes straight to Finally.
             Select Case m_BgKousin.Result
-                Case bgKousinResult.OK, bgKousinResult.NG
+                Case bgKousinResult.OK, bgKousinResult.Warikomi
                 Case Else
                     Exit Try
             End Select

@@ -79,7 +79,7 @@ Partial Public Class FRM_D81_001
             End With
 
             m_clsSha = New CLS_D81_Sha(FK01.gcnnMain)
-            m_clsNyk = New CLS_D71_Nyk(FK01.gcnnMain)
+            m_clsNyk = New ReceiptDataAccess(FK01.gcnnMain)
             m_clsSirsk = New CLS_M42_Sirsk(FK01.gcnnMain)
             m_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)
             m_clsKaisyu = New CLS_M23_Kaisyu(FK01.gcnnMain)

@@ -207,7 +207,7 @@ Partial Public Class FRM_D81_001
     End Sub
 
     Private Sub txtDenNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtDenNo.KeyDown
-        Dim typResultArray As New List(Of FK03Sha.gtypFK03Sha)                  '検索結果格納用
+        Dim typResultArray As New List(Of FK03Sha.PaymentSlipRow)                  '検索結果格納用
         Dim nRtn As Integer                     '関数戻り値
         Dim stPgid As String = ""               '呼出元情報
         Dim hWnd As IntPtr                      '自画面のae-top用
@@ -230,7 +230,7 @@ Partial Public Class FRM_D81_001
                                 ' RTN_OK is taken to mean at least one result, and only the
                                 ' first is used.
                                 With typResultArray(0)
-                                    txtDenNo.Text = .DEN_NO
+                                    txtDenNo.Text = .SlipNo
                                     txtDenNo.Modified = False
                                     txtSirskCd.Text = .SIRSK_CD
                                     txtSirskCd.Modified = False
@@ -266,7 +266,7 @@ Partial Public Class FRM_D81_001
                     hWnd = Me.Handle
                     FK01.FK01_FncToTopGamen(hWnd, stPgid)   '自分を最前面に移動させる
                     If nRtn = RTN_OK Then
-                        txtDenNo.Text = typResultArray(0).DEN_NO
+                        txtDenNo.Text = typResultArray(0).SlipNo
                         txtDenNo.Modified = False
                         ' In Add_2 only the slip number is copied, so the supplier already
                         ' chosen is kept.

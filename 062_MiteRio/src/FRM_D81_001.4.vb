@@ -125,8 +125,8 @@ Partial Public Class FRM_D81_001
                 .ColCnt_All = 0                     '１行のセル配置列数 全数（使用列数＋スプレッド上で使用する非表示項目の数）
                 .FldCnt_Dsp = 12                    '項目数      使用数（実配置定義数）
                 .FldCnt_All = 16                    '項目数      全数（使用数＋スプレッド上で使用する非表示項目の数）
-                ' Fld has FldCnt_All (16) slots. The hidden-field loop writes up to Fld(CHECK_FL +
-                ' 4), so CHECK_FL + 4 must stay below 16.
+                ' Fld has FldCnt_All (16) slots. The hidden-field loop writes up to Fld(CHECK_MK +
+                ' 4), so CHECK_MK + 4 must stay below 16.
                 ReDim .Fld(.FldCnt_All - 1)         '項目情報
 
                 'キースプレッドの空行用設定
@@ -140,9 +140,9 @@ Partial Public Class FRM_D81_001
             Dim intRetu As Integer
             Dim intDan As Integer
 
-            ' Every index from 0 to CHECK_FL must have a Case below. An unmatched fldId value
+            ' Every index from 0 to CHECK_MK must have a Case below. An unmatched fldId value
             ' falls to Case Else and aborts the whole setup with C_ERROR.
-            For intCount As Integer = 0 To fldId.CHECK_FL                 'セル配置定義項目
+            For intCount As Integer = 0 To fldId.CHECK_MK                 'セル配置定義項目
                 With m_SpdInfo.Fld(intCount)
                     .Initialize()
                     .Nm = CType(intCount, fldId).ToString
@@ -150,77 +150,77 @@ Partial Public Class FRM_D81_001
                     .IsSkip = False
                     .CanEditAsNewRow = False
                     Select Case intCount
-                        Case fldId.SEL                              '選択ボタン
+                        Case fldId.DelChk                              '削除
                             .Retu = 0
                             .Dan = 0
-                            ' SEL spans both tiers of the record in column 0.
+                            ' DelChk spans both tiers of the record in column 0.
                             .RowSpan = 2
-                            ' SEL and TEKI_DSP start skipped. The skip table can add skips but
+                            ' DelChk and KOZA_SYU_NM start skipped. The skip table can add skips but
                             ' never clears these.
                             .IsSkip = True
                             .CellStyleNm = C_STYLENAME_CHK          '書式名称
                             .ValueAsNewRow = False                  '行挿入時設定値
-                        Case fldId.SIRSK_CD                         '仕入先コード
+                        Case fldId.DENKU_RM                         '伝区
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT         '書式名称
                             .ValueAsNewRow = ""                     '行挿入時設定値
                             .CanEditAsNewRow = True                 '行挿入時の使用可フラグ
-                        Case fldId.SIRSK_NM                         '仕入先名
+                        Case fldId.KOZA_NM                         '取引口座
                             .Retu = 2
                             .Dan = 0
                             .ColSpan = 3
                             .CellStyleNm = C_STYLENAME_TEXT         '書式名称
                             .ValueAsNewRow = ""                     '行挿入時設定値
                             .CanEditAsNewRow = True                 '行挿入時の使用可フラグ
-                        Case fldId.TAN_NM                           '担当者名称
-                            ' TAN_NM sits in tier 1 under the three-column span of SIRSK_NM, and
-                            ' TEKI_DSP shares column 5 with KIN. Fields may share a Retu only on
+                        Case fldId.TEG_NO                           '手形No
+                            ' TEG_NO sits in tier 1 under the three-column span of KOZA_NM, and
+                            ' KOZA_SYU_NM shares column 5 with KIN. Fields may share a Retu only on
                             ' different Dan.
                             .Retu = 2
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT         '書式名称
                             .ValueAsNewRow = ""                     '行挿入時設定値
-                        Case fldId.DEN_YMD                          '伝票日付
+                        Case fldId.FUR_YMD                          '振出日
                             .Retu = 3
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD          '書式名称
                             .ValueAsNewRow = ""                     '行挿入時設定値
-                        Case fldId.SIME_YMD                         '締日付
+                        Case fldId.TEG_YMD                         '手形期日
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_YMD          '書式名称
                             .ValueAsNewRow = ""                '行挿入時設定値
-                        Case fldId.TEKI_DSP                         '摘要表示
+                        Case fldId.KOZA_SYU_NM                         '口座種別
                             .Retu = 5
                             .Dan = 0
                             .IsSkip = True
                             .CellStyleNm = C_STYLENAME_TEXT         '書式名称
                             .ValueAsNewRow = ""                     '行挿入時設定値
-                        Case fldId.KIN                              '金額
+                        Case fldId.KIN                              '支払額
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN          '書式名称
                             .ValueAsNewRow = 0D                     '行挿入時設定値
                             .CanEditAsNewRow = True                 '行挿入時の使用可フラグ
-                        Case fldId.MIHA_KIN                         '未払金額
+                        Case fldId.MIHA_KIN                         '内未払額
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN          '書式名称
                             .ValueAsNewRow = 0D                     '行挿入時設定値
                             .CanEditAsNewRow = True                 '行挿入時の使用可フラグ
-                        Case fldId.TEKI_CD                          '摘要コード
+                        Case fldId.BIKOU                          '備考
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT         '書式名称
                             .ValueAsNewRow = ""                     '行挿入時設定値
                             .CanEditAsNewRow = True                 '行挿入時の使用可フラグ
-                        Case fldId.TEKI_NM1                         '摘要名
+                        Case fldId.TOKSK_RM                         '相殺得意先
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT         '書式名称
                             .ValueAsNewRow = ""                     '行挿入時設定値
-                        Case fldId.CHECK_FL                         'チェックフラグ
+                        Case fldId.CHECK_MK                         'ﾏｰｸ
                             .Retu = 8
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK          '書式名称==左寄せに
@@ -242,9 +242,9 @@ Partial Public Class FRM_D81_001
             intRetu = m_SpdInfo.ColCnt_Dsp
             intDan = -1
             ' The four hidden fields fill two columns to the right of the displayed ones, two
-            ' tiers each: CHECK_FL+1 at (ColCnt_Dsp, 0), +2 at (ColCnt_Dsp, 1), +3 at
+            ' tiers each: CHECK_MK+1 at (ColCnt_Dsp, 0), +2 at (ColCnt_Dsp, 1), +3 at
             ' (ColCnt_Dsp+1, 0), +4 at (ColCnt_Dsp+1, 1). ColCnt_All ends at ColCnt_Dsp + 2.
-            For intCount As Integer = fldId.CHECK_FL + 1 To fldId.CHECK_FL + 4  'セル配置定義以外で使用する項目
+            For intCount As Integer = fldId.CHECK_MK + 1 To fldId.CHECK_MK + 4  'セル配置定義以外で使用する項目
                 intDan = intDan + 1
                 If intDan > 1 Then
                     intDan = 0
@@ -259,16 +259,16 @@ Partial Public Class FRM_D81_001
                     .IsSkip = True
                     .CanEditAsNewRow = False
                     Select Case intCount
-                        Case fldId.CHECK_FL + 1                         '非表示：DUMMY01
+                        Case fldId.CHECK_MK + 1                         '非表示：MEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER          '書式名称
                             .ValueAsNewRow = 0                          '行挿入時設定値
-                        Case fldId.CHECK_FL + 2                         '非表示：DUMMY02
+                        Case fldId.CHECK_MK + 2                         '非表示：DENKU_CD
                             .CellStyleNm = C_STYLENAME_TEXT             '書式名称
                             .ValueAsNewRow = ""                         '行挿入時設定値
-                        Case fldId.CHECK_FL + 3
+                        Case fldId.CHECK_MK + 3
                             .CellStyleNm = C_STYLENAME_TEXT             '書式名称
                             .ValueAsNewRow = ""                         '行挿入時設定値
-                        Case fldId.CHECK_FL + 4
+                        Case fldId.CHECK_MK + 4
                             .CellStyleNm = C_STYLENAME_TEXT             '書式名称
                             .ValueAsNewRow = ""                         '行挿入時設定値
                         Case Else
@@ -387,7 +387,7 @@ Partial Public Class FRM_D81_001
             ' on every field. Settings are only ever switched on here; no row can restore a tab
             ' stop or clear IsSkip.
             For intCount As Integer = 0 To DS_C11.Tables(0).Rows.Count - 1
-                ' A null CHECK_FL makes CInt throw, which ends in the Catch and returns C_ERROR,
+                ' A null CHECK_MK makes CInt throw, which ends in the Catch and returns C_ERROR,
                 ' leaving any rows already read applied.
                 If CInt(DS_C11.Tables(0).Rows(intCount)("CHECK_FL")) = 1 Then
                     ' The KOUMOKU keys for grid fields differ from the fldId names they map to, so
@@ -408,25 +408,25 @@ Partial Public Class FRM_D81_001
                         Case "FB_FL"
                             chkFbFl.TabStop = False
                         Case "DENKU_CD"
-                            m_SpdInfo.Fld(fldId.SIRSK_CD).IsSkip = True
+                            m_SpdInfo.Fld(fldId.DENKU_RM).IsSkip = True
                         Case "KOZA_NO"
-                            m_SpdInfo.Fld(fldId.SIRSK_NM).IsSkip = True
+                            m_SpdInfo.Fld(fldId.KOZA_NM).IsSkip = True
                         Case "TEG_NO"
-                            m_SpdInfo.Fld(fldId.TAN_NM).IsSkip = True
+                            m_SpdInfo.Fld(fldId.TEG_NO).IsSkip = True
                         Case "FUR_YMD"
-                            m_SpdInfo.Fld(fldId.DEN_YMD).IsSkip = True
+                            m_SpdInfo.Fld(fldId.FUR_YMD).IsSkip = True
                         Case "TEG_YMD"
-                            m_SpdInfo.Fld(fldId.SIME_YMD).IsSkip = True
+                            m_SpdInfo.Fld(fldId.TEG_YMD).IsSkip = True
                         Case "KIN"
                             m_SpdInfo.Fld(fldId.KIN).IsSkip = True
                         Case "MIHA_KIN"
                             m_SpdInfo.Fld(fldId.MIHA_KIN).IsSkip = True
                         Case "BIKOU"
-                            m_SpdInfo.Fld(fldId.TEKI_CD).IsSkip = True
+                            m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
                         Case "TOKSK_CD"
-                            m_SpdInfo.Fld(fldId.TEKI_NM1).IsSkip = True
+                            m_SpdInfo.Fld(fldId.TOKSK_RM).IsSkip = True
                         Case "CHECK_MK"
-                            m_SpdInfo.Fld(fldId.CHECK_FL).IsSkip = True
+                            m_SpdInfo.Fld(fldId.CHECK_MK).IsSkip = True
                     End Select
                 End If
             Next
@@ -558,7 +558,7 @@ Partial Public Class FRM_D81_001
                 For intCount As Integer = 0 To Mrk.Length - 1
                     Mrk(intCount) = False
                 Next
-                For intIDCnt As Integer = 0 To fldId.CHECK_FL
+                For intIDCnt As Integer = 0 To fldId.CHECK_MK
                     With m_SpdInfo.Fld(intIDCnt)
                         If .IsDisp = True Then
                             For intCount As Integer = .Retu To .Retu + .ColSpan - 1

@@ -47,13 +47,13 @@ Partial Public Class FRM_D81_001
 
                     Select Case nFldIdx
 
-                        Case SPD_001_COL_DENKU_RM
+                        Case fldId.DENKU_RM
                             m_curEditor = cboEditor_Denku
                             GoTo SET_END
-                        Case SPD_001_COL_KOZA_NM
+                        Case fldId.KOZA_NM
                             m_curEditor = cboEditor_Koza
                             GoTo SET_END
-                        ' txtEditorStr_Nm is shared by fields 3, 9 and SPD_001_COL_TOKSK_RM. Any
+                        ' txtEditorStr_Nm is shared by fields 3, 9 and fldId.TOKSK_RM. Any
                         ' property a case does not set keeps the value from whichever case
                         ' configured the editor last, so each case must set everything it relies
                         ' on.
@@ -70,10 +70,10 @@ Partial Public Class FRM_D81_001
                             m_curEditor = txtEditorStr_Nm
                             GoTo SET_END
 
-                        Case SPD_001_COL_KIJITU_YMD, SPD_001_COL_TEGTKGEN_YMD
+                        Case fldId.FUR_YMD, fldId.TEG_YMD
                             m_curEditor = txtEditorYmd
                             GoTo SET_END
-                        Case SPD_001_COL_KNG, SPD_001_COL_TESUURYO
+                        Case fldId.KIN, fldId.MIHA_KIN
                             With txtEditorNum
                                 ' The range of ±99,999,999,999 matches the 11 integer digits given
                                 ' to SetInputFields below.
@@ -102,7 +102,7 @@ Partial Public Class FRM_D81_001
                         ' The partner name editor is read-only and uses its side button.
                         ' CellUpdateFromEditor writes this field from m_MeisaiInput_Toksk, not
                         ' from the typed text.
-                        Case SPD_001_COL_TOKSK_RM
+                        Case fldId.TOKSK_RM
                             With txtEditorStr_Nm
                                 .MaxLength = 20
                                 .ContentAlignment = ContentAlignment.MiddleLeft
@@ -177,7 +177,7 @@ SET_END:
             SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, nFldIdx, nRowTop)
 
             '現データ状況
-            strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_DENKU_CD).Dan, m_SpdInfo.Fld(SPD_001_COL_DENKU_CD).Retu)
+            strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             nDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuSha, strDenkuCd)
 
             Select Case TypeName(m_curEditor)
@@ -188,7 +188,7 @@ SET_END:
                 Case "Ctl_GcColorNum"
                     Dim nValue As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, m_curRow, m_curCol)
                     Select Case nFldIdx
-                        Case SPD_001_COL_KNG, SPD_001_COL_TESUURYO
+                        Case fldId.KIN, fldId.MIHA_KIN
                             Dim lngCalcFugo As Integer
                             ' Sign rule example: SUR_FUGO -1 times TANKA_FUGO 1 gives -1. If
                             ' either factor is 0, the product is 0 and KNG_FUGO decides instead.
@@ -222,15 +222,15 @@ SET_END:
 
                 Case "Ctl_GcColorCombo" : Dim edit As Ctl_GcColorCombo = m_curEditor
                     Select Case nFldIdx
-                        Case SPD_001_COL_DENKU_RM
+                        Case fldId.DENKU_RM
                             nIdx = nDenkuIdx
                             edit.SelectedIndex = nIdx
                             edit.Modified = False
 
-                        Case SPD_001_COL_KOZA_NM
+                        Case fldId.KOZA_NM
                             '---------------------------------------------
                             '現口座の配列インデックスを設定
-                            strKozaCd = SpdComm.GetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_KOZA_CD).Dan, m_SpdInfo.Fld(SPD_001_COL_KOZA_CD).Retu)
+                            strKozaCd = SpdComm.GetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.KOZA_CD).Dan, m_SpdInfo.Fld(fldId.KOZA_CD).Retu)
 
                             nIdx = FK07.FK07_GetKozaIdx(m_Koza, strKozaCd)    '口座配列インデックス
 
@@ -249,7 +249,7 @@ SET_END:
             '以下の処理に必要なデータのクリア
             m_MeisaiInput_Koza.Initialize()
             ' Cleared on every editor load, so a partner chosen on an earlier row cannot be
-            ' written into this row's SPD_001_COL_TOKSK_CD.
+            ' written into this row's fldId.TOKSK_CD.
             m_MeisaiInput_Toksk.Initialize()
 
         Catch ex As Exception
@@ -419,19 +419,19 @@ SET_END:
             '現明細状況
             '-------------------------------------
             '電区社
-            strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_DENKU_CD).Dan, m_SpdInfo.Fld(SPD_001_COL_DENKU_CD).Retu)
+            strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             nDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuSha, strDenkuCd)
 
 
             Select Case nFldIdx
-                Case SPD_001_COL_DENKU_RM
+                Case fldId.DENKU_RM
                     '----------------------------------------------------
                     'コードの設定
-                    SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_DENKU_CD).Dan, m_SpdInfo.Fld(SPD_001_COL_DENKU_CD).Retu, strVal1, bPut)
+                    SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu, strVal1, bPut)
                     ' Dependent cells are updated only when the code cell write reports bPut True.
                     If bPut = True Then
 
-                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_DENKU_RM).Dan, m_SpdInfo.Fld(SPD_001_COL_DENKU_RM).Retu, strVal2, False)
+                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, m_SpdInfo.Fld(fldId.DENKU_RM).Retu, strVal2, False)
 
                         Call SpdInput_On_Denku(nRowTop, True)
 
@@ -439,21 +439,21 @@ SET_END:
 
                 ' The combo's SelectedIndex is used directly as the index into m_Koza, so the
                 ' combo items must be in the same order as m_Koza.
-                Case SPD_001_COL_KOZA_NM
+                Case fldId.KOZA_NM
                     '口座情報が更新された場合
 
-                    SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_KOZA_CD).Dan, m_SpdInfo.Fld(SPD_001_COL_KOZA_CD).Retu, m_Koza(nIdx).KOZA_CD, bPut)
+                    SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.KOZA_CD).Dan, m_SpdInfo.Fld(fldId.KOZA_CD).Retu, m_Koza(nIdx).KOZA_CD, bPut)
                     If bPut = True Then
 
-                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_KOZA_NM).Dan, m_SpdInfo.Fld(SPD_001_COL_KOZA_NM).Retu, m_Koza(nIdx).KOZA_NM, False)
-                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_KOZA_SYU_NM).Dan, m_SpdInfo.Fld(SPD_001_COL_KOZA_SYU_NM).Retu, GetKozaSyuNm(m_Koza(nIdx).KOZA_SYU), False)
+                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.KOZA_NM).Dan, m_SpdInfo.Fld(fldId.KOZA_NM).Retu, m_Koza(nIdx).KOZA_NM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.KOZA_SYU_NM).Dan, m_SpdInfo.Fld(fldId.KOZA_SYU_NM).Retu, GetKozaSyuNm(m_Koza(nIdx).KOZA_SYU), False)
 
                     End If
 
-                Case SPD_001_COL_KIJITU_YMD
+                Case fldId.FUR_YMD
                     '期日が更新された場合、手形期限を自動算出
 
-                    SpdComm.SetCellValue_Date(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_KIJITU_YMD).Dan, m_SpdInfo.Fld(SPD_001_COL_KIJITU_YMD).Retu, strText, bPut)
+                    SpdComm.SetCellValue_Date(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.FUR_YMD).Dan, m_SpdInfo.Fld(fldId.FUR_YMD).Retu, strText, bPut)
                     If bPut = True Then
                         ' A blank date leaves the bill deadline as it was. Otherwise deadline =
                         ' date + m_Sirsk.TEGATA_SITE days (a site of 30 adds 30 calendar days,
@@ -462,22 +462,22 @@ SET_END:
                         If strText.Trim <> "" Then
                             '手形期限を設定→期日＋支払管理情報の手形サイト
                             Dim strTegtkgen_Ymd As String = Com06.Com06_ToDate(strText, Com06.DATESTR_TYPE.YMD).AddDays(m_Sirsk.TEGATA_SITE).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)
-                            SpdComm.SetCellValue_Date(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_TEGTKGEN_YMD).Dan, m_SpdInfo.Fld(SPD_001_COL_TEGTKGEN_YMD).Retu, strTegtkgen_Ymd, False)
+                            SpdComm.SetCellValue_Date(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.TEG_YMD).Dan, m_SpdInfo.Fld(fldId.TEG_YMD).Retu, strTegtkgen_Ymd, False)
                         End If
                     End If
 
-                Case SPD_001_COL_TEGTKGEN_YMD
-                    SpdComm.SetCellValue_Date(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_TEGTKGEN_YMD).Dan, m_SpdInfo.Fld(SPD_001_COL_TEGTKGEN_YMD).Retu, strText, bPut)
+                Case fldId.TEG_YMD
+                    SpdComm.SetCellValue_Date(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.TEG_YMD).Dan, m_SpdInfo.Fld(fldId.TEG_YMD).Retu, strText, bPut)
 
-                Case SPD_001_COL_KNG
-                    SpdComm.SetCellValue_Decimal(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_KNG).Dan, m_SpdInfo.Fld(SPD_001_COL_KNG).Retu, decNum, bPut)
-                Case SPD_001_COL_TESUURYO
-                    SpdComm.SetCellValue_Decimal(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_TESUURYO).Dan, m_SpdInfo.Fld(SPD_001_COL_TESUURYO).Retu, decNum, bPut)
+                Case fldId.KIN
+                    SpdComm.SetCellValue_Decimal(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, decNum, bPut)
+                Case fldId.MIHA_KIN
+                    SpdComm.SetCellValue_Decimal(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.MIHA_KIN).Dan, m_SpdInfo.Fld(fldId.MIHA_KIN).Retu, decNum, bPut)
 
-                Case SPD_001_COL_TOKSK_RM
-                    SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_TOKSK_CD).Dan, m_SpdInfo.Fld(SPD_001_COL_TOKSK_CD).Retu, m_MeisaiInput_Toksk.TOKSK_CD, bPut)
+                Case fldId.TOKSK_RM
+                    SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.TOKSK_CD).Dan, m_SpdInfo.Fld(fldId.TOKSK_CD).Retu, m_MeisaiInput_Toksk.TOKSK_CD, bPut)
                     If bPut = True Then
-                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_TOKSK_RM).Dan, m_SpdInfo.Fld(SPD_001_COL_TOKSK_RM).Retu, m_MeisaiInput_Toksk.TOKSK_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.TOKSK_RM).Dan, m_SpdInfo.Fld(fldId.TOKSK_RM).Retu, m_MeisaiInput_Toksk.TOKSK_RM, False)
                     End If
 
                 Case 3
@@ -507,10 +507,10 @@ SET_END:
 
                     '行の最後の項目で行の追加がされる場合
                     If m_GamenKyoka.RowDel Then
-                        ' DUMMY1 of the block that is no longer last is unlocked and made editable
+                        ' The delete check of the block that is no longer last is unlocked and made editable
                         ' only when row deletion is allowed.
-                        spd1_Main.Cells(nRowTop + m_SpdInfo.Fld(SPD_001_COL_DUMMY1).Dan, m_SpdInfo.Fld(SPD_001_COL_DUMMY1).Retu).Locked = False
-                        SpdComm.SetCellState_Editable(spd1_Main, nRowTop + m_SpdInfo.Fld(SPD_001_COL_DUMMY1).Dan, m_SpdInfo.Fld(SPD_001_COL_DUMMY1).Retu, True)
+                        spd1_Main.Cells(nRowTop + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu).Locked = False
+                        SpdComm.SetCellState_Editable(spd1_Main, nRowTop + m_SpdInfo.Fld(fldId.DelChk).Dan, m_SpdInfo.Fld(fldId.DelChk).Retu, True)
                     End If
                     '行の追加
                     With m_DenkuSha(m_nInitDenkuIdx)
@@ -520,8 +520,8 @@ SET_END:
                     Call SpdReNumber()
                 End If
 
-                ' Only the amount and fee fields affect totals.
-                If nFldIdx = SPD_001_COL_KNG Or nFldIdx = SPD_001_COL_TESUURYO Then
+                ' Only the amount and unpaid-amount fields affect totals.
+                If nFldIdx = fldId.KIN Or nFldIdx = fldId.MIHA_KIN Then
                     Call RefreshTotal(nRowTop)
                 End If
 
@@ -533,7 +533,7 @@ SET_END:
             '---------------------------------------------------
             If m_Sirsk.TESUURYO_FL = FKDef.genmTesuuryoFl.Senpou AndAlso Me.chkFbFl.Checked = True Then
                 If strDenkuCd = "310" OrElse strDenkuCd = "380" Then
-                    If nFldIdx = SPD_001_COL_KNG OrElse nFldIdx = SPD_001_COL_KOZA_NM Then '金額、口座
+                    If nFldIdx = fldId.KIN OrElse nFldIdx = fldId.KOZA_NM Then '金額、口座
                         '上記２項目が更新された場合処理を行う
                         If bPut = True Then
                             Call SpdAutoAdd_TesuuryoMeisai(nRowTop)          '手数料明細行追加処理（手数料設定=先方）

@@ -166,7 +166,7 @@ Partial Public Class FRM_D81_001
 
                 ' The message is shown here directly. The caller gets a nonzero return with
                 ' PO_ErrMsg possibly empty, so it must not rely on the text to detect failure.
-                If .SIYO_KBN = FKDef.genmSiyoKbn.Fukasu Then
+                If .SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff Then
                     MessageBox.Show("入力された支払先は使用区分が「使用しない」に設定されているため、新規伝票を作成できません。" & vbCrLf &
                                     "新規伝票を作成するには、仕入先登録で使用区分を変更して下さい。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     GoTo ErrCheck_Add_1_Err
@@ -200,7 +200,7 @@ Partial Public Class FRM_D81_001
 
                 ' m_Target.SHADEN_SYU_FL must already hold the chosen payment type before this
                 ' check runs. No focus control is set for this error.
-                If (.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto) AndAlso (m_Target.SHADEN_SYU_FL <> FKDef.genmShaDenSyuFl.Tujyo) Then
+                If (.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto) AndAlso (m_Target.SHADEN_SYU_FL <> FKDef.genmNyuShaDenSyuFl.Normal) Then
                     '外国人の支払先が対象で、支払伝区種類に「通常支払」以外が指定されている場合エラー
                     PO_ErrMsg = "この支払先は海外のため、支払伝区種類は通常支払のみ指定可能です。"
                     GoTo ErrCheck_Add_1_Err
@@ -322,7 +322,7 @@ ErrCheck_Add_1_Err:
 
             ' This is the same rule as on add, but here it can only fail if stored data disagrees
             ' with the supplier master. It is treated as fatal, not as a lock.
-            If (m_Sirsk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto) AndAlso (m_Target.SHADEN_SYU_FL <> FKDef.genmShaDenSyuFl.Tujyo) Then
+            If (m_Sirsk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto) AndAlso (m_Target.SHADEN_SYU_FL <> FKDef.genmNyuShaDenSyuFl.Normal) Then
                 '外国人の支払先が対象で、支払伝区種類に「通常支払」以外が指定されている場合異常で続行不可
                 PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & "この支払先は海外であるにも関わらず、支払伝区種類が通常支払以外となっているため、本画面で処理続行できません。" & vbCrLf & "（支払伝票登録後に仕入先の国内/海外区分を変更した可能性があります。）" & vbCrLf & vbCrLf & "システム管理者に連絡して下さい。"
                 GoTo ErrCheck_Edit_1_Err
@@ -454,7 +454,7 @@ ErrCheck_Add_1_Err:
                                             If PI_IsQuickEdit Then
                                                 MyBase.Show()
                                             End If
-                                            If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Ari Then
+                                            If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Common Then
                                                 MessageBox.Show(sTitle & "の支払締切済みです。" & vbCrLf & "修正できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                             Else
                                                 MessageBox.Show(sTitle & "の支払締切済み、支払書発行済みです。" & vbCrLf & "修正できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -472,7 +472,7 @@ ErrCheck_Add_1_Err:
                                             If PI_IsQuickEdit Then
                                                 MyBase.Show()
                                             End If
-                                            If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Ari Then
+                                            If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Common Then
                                                 MessageBox.Show(sTitle & "の支払締切済みですので修正できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                             Else
                                                 MessageBox.Show(sTitle & "の支払締切済みですので修正できません。" & vbCrLf & "支払書は未発行です。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -513,7 +513,7 @@ ErrCheck_Add_1_Err:
                         End If
 
                         ' A supplier set to unused still lets its old slips load, but read-only.
-                        If m_Sirsk.SIYO_KBN = FKDef.genmSiyoKbn.Fukasu Then
+                        If m_Sirsk.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff Then
                             m_GamenKyoka.EditValue = False          '画面の入力を不許可モードにする
                             m_GamenKyoka.RowAdd = False             '行追加を不許可モードにする
                             m_GamenKyoka.RowDel = False             '行削除を不許可モードにする
@@ -584,7 +584,7 @@ ErrCheck_Add_1_Err:
                                     If Not (gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari) Then
                                         ' '編集を禁ずる
                                         m_GamenKyoka.DbKousin = False           'DB更新を不許可モードにする
-                                        If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Ari Then
+                                        If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Common Then
                                             MessageBox.Show(sTitle & "の支払締切済みです。" & vbCrLf & "削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                         Else
                                             MessageBox.Show(sTitle & "の支払締切済み、支払書発行済みです。" & vbCrLf & "削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -595,7 +595,7 @@ ErrCheck_Add_1_Err:
                                     If Not (gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari) Then
                                         '削除を禁ずる
                                         m_GamenKyoka.DbKousin = False           'DB更新を不許可モードにする
-                                        If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Ari Then
+                                        If m_Sirsk.CHU_PRN_FL = genmChuPrnFl.Common Then
                                             MessageBox.Show(sTitle & "の支払締切済みですので削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                         Else
                                             MessageBox.Show(sTitle & "の支払締切済みですので削除できません。" & vbCrLf & "支払書は未発行です。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -618,7 +618,7 @@ ErrCheck_Add_1_Err:
                         MessageBox.Show("指定されたデータは転記済みのため、削除できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     End If
 
-                    If m_Sirsk.SIYO_KBN = FKDef.genmSiyoKbn.Fukasu Then
+                    If m_Sirsk.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff Then
                         m_GamenKyoka.DbKousin = False           'DB更新を不許可モードにする
                         If PI_IsQuickEdit Then
                             MyBase.Show()    'ShowDialogで表示していれば、ここでDB表示

@@ -10,7 +10,7 @@ Imports MiteRio.MDL_DBA
 Imports MiteRio.MDL_FK14
 Imports MiteRio.MDL_FK04
 Imports MiteRio.CLS_D81_Sha
-Imports MiteRio.CLS_D71_Nyk
+Imports MiteRio.ReceiptDataAccess
 Imports MiteRio.CLS_M42_Sirsk
 Imports MiteRio.CLS_M24_Koza
 Imports MiteRio.CLS_M32_Toksk
@@ -130,7 +130,7 @@ Partial Public Class FRM_D81_001
 
 
     Private m_clsSha As CLS_D81_Sha             '社計仮勘定クラス
-    Private m_clsNyk As CLS_D71_Nyk             '入金入力クラス
+    Private m_clsNyk As ReceiptDataAccess             '入金入力クラス
 
     Private m_clsSirsk As CLS_M42_Sirsk         '仕入先マスタクラス
     Private m_clsKoza As CLS_M24_Koza           '口座マスタクラス

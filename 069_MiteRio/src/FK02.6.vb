@@ -424,7 +424,7 @@ Partial Public Module FK02
         Public KNG_HSU_FL As Integer   '品_金額桁数F
         Public SIYO_KBN As Integer  '品_使用区分
         '-----画面表示用--------
-        Public HINDO As Integer    '品_品度
+        Public HINDO As String     '品_品度
         Public M50_SOUKO_RM As String		'M50.SOUKO_RM
         Public M50_JIGYOU_CD As String		'M50.JIGYOU_CD
         Public M09_HIN_NM As String		'M09.HIN_NM

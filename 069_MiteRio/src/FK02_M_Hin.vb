@@ -116,7 +116,7 @@ Partial Public Module FK02
             CASE_TANI_NM = ""
             KNG_HSU_FL = 0
             SIYO_KBN = 0
-            HINDO = 0
+            HINDO = ""
             M50_SOUKO_RM = ""
             M50_JIGYOU_CD = ""
             M09_HIN_NM = ""

@@ -1585,6 +1585,7 @@ Public Module FKDef
     Public Enum genmKaikeiSoft As Integer
         Nasi = 0
         Yayoi = 1
+        NEC_AIDEE = 2
         Bugyo_i = 3
         Daijin = 4
     End Enum

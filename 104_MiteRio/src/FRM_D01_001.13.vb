@@ -409,79 +409,79 @@ Partial Public Class FRM_D01_001
 
                 Select Case Ret
 
-                    Case SPD_COL_KBN_DELETE
+                    Case fldId.DelChk
                         '削除
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
 
-                    Case SPD_COL_KBN_URIKANRYOU
+                    Case fldId.LOSS_FL
                         '失注
                         lblSetumei.Text = "【失注】この行を失注扱いにする場合はチェックをつけて下さい"
 
-                    Case SPD_COL_KBN
+                    Case fldId.DENKU_RM
                         '伝区
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
 
-                    Case SPD_COL_SIREKANRYOU
+                    Case fldId.JYU_SUMI_FL
                         '受注済
                         lblSetumei.Text = "【受注済】受注リレーされると自動的にONになります"
 
-                    Case SPD_COL_SYOCD
+                    Case fldId.HIN_CD
                         '商品CD
                         lblSetumei.Text = "【商品コード】摘要/メモ以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
 
-                    Case SPD_COL_SYOMEI1
+                    Case fldId.HIN_NM1
                         '品名
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
 
                     ' The column title comes from gstrKIKAKU_TITLE, so the hint uses the same
                     ' configurable wording as the grid.
-                    Case SPD_COL_KIKAKU
+                    Case fldId.KIKAKU
                         '規格
                         lblSetumei.Text = "【" & gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & gstrKIKAKU_TITLE & "が自動設定されます"
 
-                    Case SPD_COL_IRISU
+                    Case fldId.IRI_SUR
                         '入数
                         If gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【入数】商品コード入力時にマスタの標準入数が自動設定されます"
                         End If
 
-                    Case SPD_COL_KENMSU
+                    Case fldId.CASE_SUR
                         'ケース数
                         lblSetumei.Text = "【ケース数】商品コード入力時に1が自動設定されます。単価区分が「Ｃ」の場合は金額がケース数に応じて計算されます"
 
-                    Case SPD_COL_KGENTAN_KBN
+                    Case fldId.G_TANKA_FL
                         '原単価区分
                         lblSetumei.Text = "【原単価区分】P=数量×単価、K=重量×単価のいずれかを指定できます。この指定に応じて見積原価が自動計算されます"
 
-                    Case SPD_COL_TANKA_KBN
+                    Case fldId.TANKA_FL
                         '単価区分
                         lblSetumei.Text = "【単価区分】P=数量×単価、C=ケース×単価、K=重量×単価のいずれかを指定できます。この指定に応じて見積金額が自動計算されます"
 
-                    Case SPD_COL_JURYO
+                    Case fldId.JUR
                         '重量
                         lblSetumei.Text = "【見積重量】単価区分または原単価区分が「Ｋ」の場合は金額および原価が重量に応じて計算されます"
 
-                    Case SPD_COL_JURYO_TANI
+                    Case fldId.JUR_TANI_NM
                         '重量単位
                         lblSetumei.Text = "【重量単位】商品コード入力時にマスタの重量単位が自動表示されます"
 
-                    Case SPD_COL_SURYO
+                    Case fldId.SUR
                         '数量
                         lblSetumei.Text = "【見積数量】単価区分または原単価区分が「Ｐ」の場合は金額および原価が数量に応じて計算されます"
 
-                    Case SPD_COL_TANI
+                    Case fldId.TANI_NM
                         '単位
                         lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
 
-                    Case SPD_COL_SURYO_TANKA
+                    Case fldId.GENTANKA
                         '原単価
                         lblSetumei.Text = "【見積原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
 
-                    Case SPD_COL_GENKIN
+                    Case fldId.GEN_ZEIOFF
                         '見積原価
                         lblSetumei.Text = "【見積原価】自動的に計算されますので基本的には入力不要です"
 
-                    Case SPD_COL_TANKA
+                    Case fldId.TANKA
                         '単価
                         lblSetumei.Text = "【見積単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価履歴、F4(space)=売上単価計算"
 
@@ -491,7 +491,7 @@ Partial Public Class FRM_D01_001
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は使用できません"
                         End If
 
-                    Case SPD_COL_KINGAKU
+                    Case fldId.KIN
                         '金額
                         lblSetumei.Text = "【見積金額】自動的に計算されますので基本的には入力不要です"
 
@@ -499,37 +499,37 @@ Partial Public Class FRM_D01_001
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は入力できません。「外貨金額×レート」が表示されます"
                         End If
 
-                    Case SPD_COL_GAITANKA
+                    Case fldId.GAI_TANKA
                         '外貨単価
                         lblSetumei.Text = "【外貨単価】外貨の場合に登録済みの通貨別単価が自動設定されます。得意先別単価が登録されている場合は得意先別単価が優先されます。通貨がJPYの場合は入力できません。F3=売上単価履歴、F4(space)=売上単価計算"
 
-                    Case SPD_COL_GAIKINGAKU
+                    Case fldId.GAI_KIN
                         '外貨金額
                         lblSetumei.Text = "【外貨金額】外貨単価をもとに自動的に計算されます。通貨がJPYの場合は入力できません"
 
-                    Case SPD_COL_BIKOU_1
+                    Case fldId.BIKOU
                         '備考１
                         lblSetumei.Text = "【備考１】この明細に関するコメント等を入力します"
 
-                    Case SPD_COL_BIKOU_2
+                    Case fldId.BIKOU2
                         '備考２
                         lblSetumei.Text = "【備考２】この明細に関するコメント等を入力します"
 
-                    Case SPD_COL_SOUKO_CD1, SPD_COL_SOUKO_CD2
+                    Case fldId.SOUKO_CD, fldId.SOUKO_RM
                         '倉庫コード
                         If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます。 F4=倉庫別在庫一覧、space=倉庫参照"
                         End If
 
-                    Case SPD_COL_SIRESAKI_CD
+                    Case fldId.SIRSK_CD
                         '仕入先コード
                         lblSetumei.Text = "【仕入先】この明細の商品の仕入先を入力します。仕入先を入力することで受注入力時に同時発注処理の対象になります"
 
-                    Case SPD_COL_CHKMARK
+                    Case fldId.CHECK_MK
                         'チェックマーク
                         lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
 
-                    Case SPD_COL_ZEI_KBN
+                    Case fldId.KAZEI_RM
                         '課税区分
                         lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
 
@@ -538,16 +538,16 @@ Partial Public Class FRM_D01_001
                 ' This runs after the first Select, so a hidden display item blanks the hint set
                 ' above for that column.
                 Select Case Ret
-                    Case SPD_COL_JURYO, SPD_COL_JURYO_TANI
-                        lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(FKDef.genmHyojiItem.Juryo_Tani) = False, "", lblSetumei.Text)
+                    Case fldId.JUR, fldId.JUR_TANI_NM
+                        lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_JUR) = False, "", lblSetumei.Text)
 
-                    Case SPD_COL_SURYO_TANKA, SPD_COL_GENKIN
-                        lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(FKDef.genmHyojiItem.Genka) = False, "", lblSetumei.Text)
+                    Case fldId.GENTANKA, fldId.GEN_ZEIOFF
+                        lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_GENKA) = False, "", lblSetumei.Text)
 
                     ' 26 is compared with Ret like the named kinds. The hint for that column is
                     ' cleared when the Kosu_Tani display item is off.
                     Case 26
-                        lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(FKDef.genmHyojiItem.Kosu_Tani) = False, "", lblSetumei.Text)
+                        lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_SIRSK) = False, "", lblSetumei.Text)
 
                 End Select
 

@@ -364,7 +364,7 @@ FuncEnd:
             Select Case PI_Mode
                 Case MyMode.Add_2, MyMode.Edit_2
                     If (m_GamenKyoka.EditValue = True) Then
-                        If (m_Target.MIT_STATE <> genmMitState.Sitemi) Then
+                        If (m_Target.MIT_STATE <> genmMitState.Sittyu) Then
                             With Me.chkSokuden_Mit
                                 ' A foreign customer only ever gets the overseas document, even
                                 ' when MIT_PRN_FL would allow a quote print.
@@ -376,7 +376,7 @@ FuncEnd:
                                         .Checked = False
                                     End If
                                 Else
-                                    If (m_Toksk.MIT_PRN_FL <> genmMitPrnFl.FuYoo) Then
+                                    If (m_Toksk.MIT_PRN_FL <> genmMitPrnFl.Nasi) Then
                                         If (FK01_Kengen_CanUse(m_nKyokaKbn_MitLst)) Then
                                             .Text = "見積書"
                                             .Enabled = True
@@ -405,9 +405,9 @@ FuncEnd:
     '*****************************************************************
     Private Sub SetRadMitState(ByVal PI_MitState As genmMitState)
 
-        ' Any state other than trial or provisional selects the normal quote button.
+        ' Any state other than lost or provisional selects the normal quote button.
         Select Case PI_MitState
-            Case genmMitState.Sitemi
+            Case genmMitState.Sittyu
                 radMitState_Sit.Checked = True
             Case genmMitState.KariMitumori
                 radMitState_Kari.Checked = True

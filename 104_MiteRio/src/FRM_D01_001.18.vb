@@ -228,35 +228,35 @@ Partial Public Class FRM_D01_001
                 For ii = 0 To (spd1_Main.RowCount - 1) - .DanSuu + 1 Step .DanSuu
 
                     '//課税区分
-                    strOld_KazType = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(Meisai.num_ZeiKbn_CD).Dan, .Fld(Meisai.num_ZeiKbn_CD).Retu)
+                    strOld_KazType = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     '//行区分
-                    strOld_GyoKbn = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(Meisai.num_GYO_KBN).Dan, .Fld(Meisai.num_GYO_KBN).Retu)
+                    strOld_GyoKbn = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu)
                     '//課税コード
-                    strOld_KazCd = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(Meisai.num_ZEI_CD).Dan, .Fld(Meisai.num_ZEI_CD).Retu)
+                    strOld_KazCd = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(fldId.ZEIRIT_KBN).Dan, .Fld(fldId.ZEIRIT_KBN).Retu)
                     '//品コード
-                    strOld_HinCd = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(Meisai.num_HIN_CD).Dan, .Fld(Meisai.num_HIN_CD).Retu)
+                    strOld_HinCd = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
                     '//入数
-                    decOld_Irisu = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_IRISU).Dan, .Fld(Meisai.num_IRISU).Retu)
+                    decOld_Irisu = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)
                     '//数量
-                    decOld_Num = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_NUM).Dan, .Fld(Meisai.num_NUM).Retu)
+                    decOld_Num = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                     '//重量
-                    decOld_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_JUR).Dan, .Fld(Meisai.num_JUR).Retu)
+                    decOld_Jur = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
                     '//ケース数
-                    decOld_CaseSu = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_CASE_SU).Dan, .Fld(Meisai.num_CASE_SU).Retu)
+                    decOld_CaseSu = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)
                     '//単価
-                    decOld_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_TANKA).Dan, .Fld(Meisai.num_TANKA).Retu)
+                    decOld_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
                     '//金額
-                    decOld_Kin = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_KIN).Dan, .Fld(Meisai.num_KIN).Retu)
+                    decOld_Kin = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
                     '//外貨単価
-                    decGaiTanka = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_GAI_TANKA).Dan, .Fld(Meisai.num_GAI_TANKA).Retu)
+                    decGaiTanka = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu)
                     '//外貨金額
-                    decGaiKin = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_GAI_KIN).Dan, .Fld(Meisai.num_GAI_KIN).Retu)
+                    decGaiKin = SpdComm.GetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu)
 
                     '//税区分
-                    strZeiKbn_Cd = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(Meisai.num_ZEI_KBN).Dan, .Fld(Meisai.num_ZEI_KBN).Retu)
+                    strZeiKbn_Cd = SpdComm.GetCellValue_String(spd1_Main, ii + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
                     '//税率
-                    intKazRit = SpdComm.GetCellValue_Integer(spd1_Main, ii + .Fld(Meisai.num_ZEI_RATE).Dan, .Fld(Meisai.num_ZEI_RATE).Retu)
+                    intKazRit = SpdComm.GetCellValue_Integer(spd1_Main, ii + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
 
                     ' Only C10, C12 and C13 rows are recalculated. Other rows are read but never
                     ' written, so their cells keep their old values. For these rows the tax rate
@@ -277,14 +277,14 @@ Partial Public Class FRM_D01_001
                             ' the price; AutoCalc_LineZei below overwrites both.
                             If PI_TaxProcFl_Old = genmTaxProcFl.DenUti Then
                                 '//●旧が内税の場合は金額を内税→外税に変換
-                                COM07_CalcZeiOff(decOld_Tanka, intKazRit, Com07_Zeikbn.Uti, _
+                                COM07_CalcZeiOff(decOld_Tanka, intKazRit, TaxDirection.Inside, _
                                                  CType(m_Toksk.TAX_HSU_FL, Com07_RoundKbn), decZeiOff, decHides)
 
                                 decOld_Tanka = decZeiOff
 
                             Else
                                 '//●旧が内税以外の場合は金額を外税→内税に変換
-                                COM07_CalcZeiOff(decOld_Tanka, intKazRit, Com07_Zeikbn.Soto, _
+                                COM07_CalcZeiOff(decOld_Tanka, intKazRit, TaxDirection.Soto, _
                                                  CType(m_Toksk.TAX_HSU_FL, Com07_RoundKbn), decZeiOff, decHides)
 
                                 ' When leaving outside tax, the new inside-tax price is the
@@ -336,25 +336,25 @@ Partial Public Class FRM_D01_001
 
                         '//----------------------------------------------------------------------
                         '単価
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_TANKA).Dan, .Fld(Meisai.num_TANKA).Retu, decOld_Tanka, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, decOld_Tanka, False)
 
                         '//金額
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_KIN).Dan, .Fld(Meisai.num_KIN).Retu, decOld_Kin, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, decOld_Kin, False)
 
                         '//外税額
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_ZEIOFF).Dan, .Fld(Meisai.num_ZEIOFF).Retu, decZeiOff, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, decZeiOff, False)
 
                         '//ひも付税額
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_Hides_Zei).Dan, .Fld(Meisai.num_Hides_Zei).Retu, decHides, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, decHides, False)
 
                         '//外貨単価
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_GAI_TANKA).Dan, .Fld(Meisai.num_GAI_TANKA).Retu, decGaiTanka, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu, decGaiTanka, False)
 
                         '//外貨金額
-                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(Meisai.num_GAI_KIN).Dan, .Fld(Meisai.num_GAI_KIN).Retu, decGaiKin, False)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, ii + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu, decGaiKin, False)
 
                         '//税率
-                        SpdComm.SetCellValue_Integer(spd1_Main, ii + .Fld(Meisai.num_ZEI_RATE).Dan, .Fld(Meisai.num_ZEI_RATE).Retu, intKazRit, False)
+                        SpdComm.SetCellValue_Integer(spd1_Main, ii + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, intKazRit, False)
 
                     End If
                 Next

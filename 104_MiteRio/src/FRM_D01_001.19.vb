@@ -37,12 +37,12 @@ Partial Public Class FRM_D01_001
 
             With m_SpdInfo
 
-                With .Fld(DIdx_HTuMitCd)
+                With .Fld(fldId.HIN_CD)
                     ' A line spans several sheet rows, so each cell is addressed as the line's
                     ' first sheet row plus the field's Dan, in column Retu.
                     strHIN_CD = GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With .Fld(IDx_SoukoCD)
+                With .Fld(fldId.SOUKO_CD)
                     strInitSoukoCD = GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
             End With
@@ -288,7 +288,7 @@ Partial Public Class FRM_D01_001
                 '得意先
                 m_Toksk = m_clsToksk.myData
             Else
-                If nRet = RTN_NG_MstNothing Then
+                If nRet = Com01Def.Com01Err.Inv Then
                     ' Only a missing customer is reported distinctly; other lookup errors return
                     ' RTN_ERR.
                     GetTokskStruct = nRet
@@ -317,9 +317,9 @@ Partial Public Class FRM_D01_001
                         m_Seqsk = m_clsToksk.myData
                     Else
                         'マスタが存在しなければ
-                        If nRet = RTN_NG_MstNothing Then
+                        If nRet = Com01Def.Com01Err.Inv Then
                             ' A missing billing party is an error here and returns RTN_ERR, not
-                            ' RTN_NG_MstNothing.
+                            ' Com01Def.Com01Err.Inv.
                             strErrMsg = "システムエラーです。" + vbCrLf + "処理対象の見積データの請求先のマスタのデータが削除されています。"
                         End If
                         Exit Function
@@ -446,35 +446,35 @@ Partial Public Class FRM_D01_001
 
                 ' The cast assumes these cells are CurrencyCellType; any other type throws and is
                 ' reported in the message box.
-                With CType(spd1_Main.Cells(PI_RowPos + .Fld(DIdx_TanKa).Dan, .Fld(DIdx_TanKa).Retu).CellType, CurrencyCellType)
+                With CType(spd1_Main.Cells(PI_RowPos + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu).CellType, CurrencyCellType)
                     ' Decimal places are set per line from m_Target, so they must be loaded before
                     ' rows are added.
                     .DecimalPlaces = m_Target.GAI_TANKA_KETA
                 End With
-                With CType(spd1_Main.Cells(PI_RowPos + .Fld(DIdx_GyouKin).Dan, .Fld(DIdx_GyouKin).Retu).CellType, CurrencyCellType)
+                With CType(spd1_Main.Cells(PI_RowPos + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu).CellType, CurrencyCellType)
                     .DecimalPlaces = m_Target.GAI_KIN_KETA
                 End With
                 ' New lines get the default slip type. m_nInitDenkuIdx must be a valid index into
                 ' m_DenkuMit.
-                SetCellValue_String(spd1_Main, PI_RowPos + .Fld(DIdx_DENKU_CD).Dan, .Fld(DIdx_DENKU_CD).Retu, m_DenkuMit(m_nInitDenkuIdx).DENKU_CD, False)
-                SetCellValue_String(spd1_Main, PI_RowPos + .Fld(DIdx_DENKU_NM).Dan, .Fld(DIdx_DENKU_NM).Retu, m_DenkuMit(m_nInitDenkuIdx).DENKU_RM, False)
+                SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, m_DenkuMit(m_nInitDenkuIdx).DENKU_CD, False)
+                SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuMit(m_nInitDenkuIdx).DENKU_RM, False)
                 '   行削除可の場合、行削除可のチェックボックスのロック解除
                 If m_GamenKyoka.RowDel Then
                     ' True only when the line sits above the last DanSuu sheet rows. The trailing
                     ' line's delete check stays locked.
                     If PI_RowPos < spd1_Main.RowCount - .DanSuu Then
-                        With .Fld(DIdx_RowCheck)
+                        With .Fld(fldId.DelChk)
                             spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = False
                             SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, True)
                         End With
                     Else
-                        With .Fld(DIdx_RowCheck)
+                        With .Fld(fldId.DelChk)
                             spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = True
                             SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, False)
                         End With
                     End If
                 Else
-                    With .Fld(DIdx_RowCheck)
+                    With .Fld(fldId.DelChk)
                         spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = True
                         SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, False)
                     End With

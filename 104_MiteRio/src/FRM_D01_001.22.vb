@@ -319,9 +319,9 @@ Partial Public Class FRM_D01_001
 
                         '************** 原価単価 **************
                         Select Case PI_HinStruct.GENKA_HOU
-                            ' Last-purchase and moving-average methods use the stock unit cost.
+                            ' Last-purchase, monthly-average and moving-average methods use the stock unit cost.
                             ' Lot and every other method use the standard cost.
-                            Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.MovingAvg, FKDef.genmGenkaHou.SoukoMovingAvg
+                            Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.MonthAvg, FKDef.genmGenkaHou.SoukoMovingAvg
                                 GEN_TNK = ZAIKO_TNK_NUKI
                             Case FKDef.genmGenkaHou.Lot
                                 GEN_TNK = HGEN_TNK_NUKI

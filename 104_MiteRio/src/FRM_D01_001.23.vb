@@ -21,59 +21,42 @@ Partial Public Class FRM_D01_001
 
             With m_SpdInfo
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Hyoji_HinCd).Dan, .Fld(genmFldInfoRetu.Hyoji_HinCd).Retu, "", False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Hyoji_HinNm).Dan, .Fld(genmFldInfoRetu.Hyoji_HinNm).Retu, "", False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "", False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "", False)
                 ' Warehouse, record and lot cells are only touched when warehouse use is enabled.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Souko_Cd).Dan, .Fld(genmFldInfoRetu.Souko_Cd).Retu, "", False)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.RECO_NO).Dan, .Fld(genmFldInfoRetu.RECO_NO).Retu, "", False)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.LOT_NO).Dan, .Fld(genmFldInfoRetu.LOT_NO).Retu, "", False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, "", False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "", False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_JIGYOU_CD).Dan, .Fld(fldId.Sou_JIGYOU_CD).Retu, "", False)
                 End If
 
                 ' Case count and per-case quantity are only touched when case entry is enabled.
                 If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.CASE_SUR).Dan, .Fld(genmFldInfoRetu.CASE_SUR).Retu, 0, False)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.IRISU).Dan, .Fld(genmFldInfoRetu.IRISU).Retu, 0, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu, 0, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu, 0, False)
                 End If
 
                 ' Both quantity units go back to "P" rather than empty, matching the default the
                 ' quantity handler starts from.
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SURYO1_TANI).Dan, .Fld(genmFldInfoRetu.SURYO1_TANI).Retu, "P", False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SURYO2_TANI).Dan, .Fld(genmFldInfoRetu.SURYO2_TANI).Retu, "P", False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Sur).Dan, .Fld(genmFldInfoRetu.Sur).Retu, 0, False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.TANKA_TANI).Dan, .Fld(genmFldInfoRetu.TANKA_TANI).Retu, "", False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Tanka).Dan, .Fld(genmFldInfoRetu.Tanka).Retu, 0, False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.TANKA_PRT_FL).Dan, .Fld(genmFldInfoRetu.TANKA_PRT_FL).Retu, "", False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.h_GenkaTanka).Dan, .Fld(genmFldInfoRetu.h_GenkaTanka).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.h_GenkaKin).Dan, .Fld(genmFldInfoRetu.h_GenkaKin).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.DENKU_KIN).Dan, .Fld(genmFldInfoRetu.DENKU_KIN).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.h_DenkuKin).Dan, .Fld(genmFldInfoRetu.h_DenkuKin).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Kingaku).Dan, .Fld(genmFldInfoRetu.Kingaku).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Gaikoku_Kin).Dan, .Fld(genmFldInfoRetu.Gaikoku_Kin).Retu, Decimal.Zero, False)             '外貨金額
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu, "P", False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA_FL).Dan, .Fld(fldId.TANKA_FL).Retu, "P", False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, 0, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, "", False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GEN_ZEIOFF).Dan, .Fld(fldId.GEN_ZEIOFF).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, 0, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu, Decimal.Zero, False)             '外貨金額
 
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.GENKA_TANI).Dan, .Fld(genmFldInfoRetu.GENKA_TANI).Retu, "", False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SIIRE_CD).Dan, .Fld(genmFldInfoRetu.SIIRE_CD).Retu, "", False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.NOUKI_TEXT).Dan, .Fld(genmFldInfoRetu.NOUKI_TEXT).Retu, "", False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.KEY1).Dan, .Fld(genmFldInfoRetu.KEY1).Retu, "", False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu, "", False)
 
-                '更新Klg項目
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Sire_KLO_CD).Dan, .Fld(genmFldInfoRetu.Sire_KLO_CD).Retu, 0, False)                         '仕入Klg
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Uri_KLO_CD).Dan, .Fld(genmFldInfoRetu.Uri_KLO_CD).Retu, 0, False)                           '売上Klg
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Raku_Kin).Dan, .Fld(genmFldInfoRetu.Raku_Kin).Retu, 0, False)                       '落札金額
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Raku_Tanka).Dan, .Fld(genmFldInfoRetu.Raku_Tanka).Retu, 0, False)                    '落札単価
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Gaikoku_Tanka).Dan, .Fld(genmFldInfoRetu.Gaikoku_Tanka).Retu, "", False)                      '外貨単価
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Gaikoku_Tanka_Kbn).Dan, .Fld(genmFldInfoRetu.Gaikoku_Tanka_Kbn).Retu, 0, False)             '外貨単価区分
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.KEY2).Dan, .Fld(genmFldInfoRetu.KEY2).Retu, "", False)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.LOT_FL).Dan, .Fld(genmFldInfoRetu.LOT_FL).Retu, 0, False)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SS_SUR).Dan, .Fld(genmFldInfoRetu.SS_SUR).Retu, 0, False)                          'SS数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.TEMP_KIN).Dan, .Fld(genmFldInfoRetu.TEMP_KIN).Retu, 0, False)                         'テンポラリー金額
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SIIR_LOT_FL).Dan, .Fld(genmFldInfoRetu.SIIR_LOT_FL).Retu, 0, False)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.GENKA_HOU_FL).Dan, .Fld(genmFldInfoRetu.GENKA_HOU_FL).Retu, 0, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu, "", False)                      '外貨単価
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu, 0, False)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu, 0, False)
 
-                '汎用その他金額
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.KIN1).Dan, .Fld(genmFldInfoRetu.KIN1).Retu, Decimal.Zero, False)                                    '金額１
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.KIN2).Dan, .Fld(genmFldInfoRetu.KIN2).Retu, Decimal.Zero, False)                                    '金額２
 
                 ' This runs after every cell is emptied, so it sees the cleared row.
                 SpdSetCellState_OneLine(PI_FirstRow)
@@ -112,17 +95,16 @@ Partial Public Class FRM_D01_001
 
             With m_SpdInfo
 
-                wk_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.DenKu).Dan, .Fld(genmFldInfoRetu.DenKu).Retu)       '電区取得
+                wk_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)       '電区取得
                 FK07.FK07_GetDenkuIdx(m_DenkuMit, wk_Denku)
 
-                wk_DenKubun = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Souko_Cd).Dan, .Fld(genmFldInfoRetu.Souko_Cd).Retu)  '倉庫コード
-                wk_HinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Hin_Cd).Dan, .Fld(genmFldInfoRetu.Hin_Cd).Retu)          '品名コード
-                wk_UriCase = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.CASE_SUR).Dan, .Fld(genmFldInfoRetu.CASE_SUR).Retu)   '売上数量（ケース数）
+                wk_DenKubun = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)  '倉庫コード
+                wk_HinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)          '品名コード
+                wk_UriCase = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)   '売上数量（ケース数）
 
                 '金額計算区分を取得
-                Dim wk_TanKbn As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SURYO1_TANI).Dan, .Fld(genmFldInfoRetu.SURYO1_TANI).Retu)         '数量１単位
-                Dim wk_GenHou As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.GENKA_HOU_FL).Dan, .Fld(genmFldInfoRetu.GENKA_HOU_FL).Retu)               '原価方法
-                Dim wk_Kin1 As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.KIN1).Dan, .Fld(genmFldInfoRetu.KIN1).Retu)     '金額１
+                Dim wk_TanKbn As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu)         '数量１単位
+                Dim wk_GenHou As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)               '原価方法
 
             End With
 
@@ -153,15 +135,15 @@ Partial Public Class FRM_D01_001
 
             With m_SpdInfo
 
-                wk_UriCase = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.CASE_SUR).Dan, .Fld(genmFldInfoRetu.CASE_SUR).Retu)       '売上数量（ケース数）
-                wk_UriIris = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.IRISU).Dan, .Fld(genmFldInfoRetu.IRISU).Retu)          '入数
+                wk_UriCase = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)       '売上数量（ケース数）
+                wk_UriIris = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)          '入数
 
                 ' The piece quantity written below comes from AutoCalc_Sur, using the case count
                 ' and per-case quantity read just above.
                 AutoCalc_Sur(wk_UriCase, wk_UriIris, wk_UriSur)
 
                 '売上数量（バラ数）を設定
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Sur).Dan, .Fld(genmFldInfoRetu.Sur).Retu, wk_UriSur, wk_SetText)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, wk_UriSur, wk_SetText)
                 If wk_SetText Then
                     Call SpdInput_On_Sur(PI_FirstRow, PI_RefreshTotal)
                 End If
@@ -211,30 +193,30 @@ Partial Public Class FRM_D01_001
 
             With m_SpdInfo
 
-                Dim wk_DenkuTank As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.DenKu).Dan, .Fld(genmFldInfoRetu.DenKu).Retu)       '電区
-                Dim wk_HinCd As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Hin_Cd).Dan, .Fld(genmFldInfoRetu.Hin_Cd).Retu)           '品名コード
-                wk_UriSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Sur).Dan, .Fld(genmFldInfoRetu.Sur).Retu)                            '売上数量（バラ数）
-                wk_LotFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.LOT_FL).Dan, .Fld(genmFldInfoRetu.LOT_FL).Retu)               'ロットフラグ
+                Dim wk_DenkuTank As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)       '電区
+                Dim wk_HinCd As String = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)           '品名コード
+                wk_UriSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)                            '売上数量（バラ数）
+                wk_LotFl = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu)               'ロットフラグ
                 ' Unit 1 is passed to the cost calculation and unit 2 to the sales and
                 ' foreign-currency calculations.
-                wk_DeKnTp_H = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SURYO1_TANI).Dan, .Fld(genmFldInfoRetu.SURYO1_TANI).Retu)       '数量１単位
-                wk_DeTkTp_H = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.SURYO2_TANI).Dan, .Fld(genmFldInfoRetu.SURYO2_TANI).Retu)       '数量２単位
+                wk_DeKnTp_H = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu)       '数量１単位
+                wk_DeTkTp_H = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA_FL).Dan, .Fld(fldId.TANKA_FL).Retu)       '数量２単位
                 If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                    wk_GeGonTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.IRISU).Dan, .Fld(genmFldInfoRetu.IRISU).Retu)          '入数
+                    wk_GeGonTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)          '入数
                 End If
-                wk_UriTan = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Tanka).Dan, .Fld(genmFldInfoRetu.Tanka).Retu)                            '売上単価
-                wk_GenTan = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.h_GenkaTanka).Dan, .Fld(genmFldInfoRetu.h_GenkaTanka).Retu)        '原単価（汎用保存）
-                wk_DenkuKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.DENKU_KIN).Dan, .Fld(genmFldInfoRetu.DENKU_KIN).Retu)         '電区金額
+                wk_UriTan = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)                            '売上単価
+                wk_GenTan = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)        '原単価（汎用保存）
+                wk_DenkuKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)         '電区金額
                 ' This is read before the cost and amount handlers below run, so the
                 ' foreign-currency calculation gets the amount as it stood on entry.
-                wk_Kingaku = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Kingaku).Dan, .Fld(genmFldInfoRetu.Kingaku).Retu)         '金額
-                wk_GenHou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.GENKA_HOU_FL).Dan, .Fld(genmFldInfoRetu.GENKA_HOU_FL).Retu)        '原価方法
+                wk_Kingaku = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)         '金額
+                wk_GenHou = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)        '原価方法
 
                 '原価金額計算
                 AutoCalc_Genka(wk_UriSur, wk_DeKnTp_H, wk_GeGonTanka, wk_LotFl, wk_UriTan, wk_GenTan, wk_GenHou, m_Toksk.KNG_HSU_FL, wk_GenKin)
                 ' The new cost amount must be in the cell before the call below, which
                 ' recalculates from that cell.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.h_GenkaKin).Dan, .Fld(genmFldInfoRetu.h_GenkaKin).Retu, wk_GenKin, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GEN_ZEIOFF).Dan, .Fld(fldId.GEN_ZEIOFF).Retu, wk_GenKin, False)
 
                 '変更後の原価金額で再計算
                 Call SpdInput_On_Genka(PI_FirstRow, False)
@@ -246,14 +228,14 @@ Partial Public Class FRM_D01_001
                     AutoCalc_Kin(wk_UriSur, wk_DeTkTp_H, wk_GeGonTanka, wk_UriTan, wk_DenkuKin, m_Toksk.KNG_HSU_FL, wk_Kin)
                     ' The yen result goes into h_DenkuKin first. The handler called next works
                     ' from that cell without refreshing totals.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.h_DenkuKin).Dan, .Fld(genmFldInfoRetu.h_DenkuKin).Retu, wk_Kin, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, wk_Kin, False)
                     Call SpdInput_On_Kin(PI_FirstRow, False)
 
                 Else
 
                     '外貨金額計算
                     AutoCalc_GaiKin(wk_UriSur, wk_DeTkTp_H, wk_GeGonTanka, wk_UriTan, wk_Kingaku, m_Toksk.KNG_HSU_FL, m_Target.GAI_KIN_KETA, wk_GaiKinF)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(genmFldInfoRetu.Gaikoku_Kin).Dan, .Fld(genmFldInfoRetu.Gaikoku_Kin).Retu, wk_GaiKinF, False)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu, wk_GaiKinF, False)
 
                     ' False, as above, leaves the single totals refresh to the end of this method.
                     Call SpdInput_On_GaiKin(PI_FirstRow, False)

@@ -107,7 +107,7 @@ Partial Public Class FRM_D01_001
                     SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(7).Dan, .m_SpdInfo.Fld(7).Retu, True)
                     SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(8).Dan, .m_SpdInfo.Fld(8).Retu, True)
                     ' Cell 12 is editable only while column 12 is shown.
-                    SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(12).Dan, .m_SpdInfo.Fld(12).Retu, g_Settei.Hyoji_ItemValue(eDispItemIdx.COLUMN_IDX_12_SHIR_VALUE))
+                    SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(12).Dan, .m_SpdInfo.Fld(12).Retu, g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_JUR))
                     SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(11).Dan, .m_SpdInfo.Fld(11).Retu, True)
                     SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(14).Dan, .m_SpdInfo.Fld(14).Retu, True)
                     ' Exactly one pair is editable: 19 and 20 for JPY, 15 and 16 for any other
@@ -137,8 +137,8 @@ Partial Public Class FRM_D01_001
                             End If
                             ' Cells 17 and 18 are editable only when the costing method is not
                             ' warehouse moving average and column 9 is shown.
-                            SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(17).Dan, .m_SpdInfo.Fld(17).Retu, (wsysGENKA_HOU <> FKDef.genmGenkaHou.SoukoMovingAvg) AndAlso g_Settei.Hyoji_ItemValue(eDispItemIdx.COLUMN_IDX_09_GENBA))
-                            SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(18).Dan, .m_SpdInfo.Fld(18).Retu, (wsysGENKA_HOU <> FKDef.genmGenkaHou.SoukoMovingAvg) AndAlso g_Settei.Hyoji_ItemValue(eDispItemIdx.COLUMN_IDX_09_GENBA))
+                            SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(17).Dan, .m_SpdInfo.Fld(17).Retu, (wsysGENKA_HOU <> FKDef.genmGenkaHou.SoukoMovingAvg) AndAlso g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_GENKA))
+                            SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(18).Dan, .m_SpdInfo.Fld(18).Retu, (wsysGENKA_HOU <> FKDef.genmGenkaHou.SoukoMovingAvg) AndAlso g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_GENKA))
                         Case "C12"
                             .spd1_Main.Cells(PI_FirstRow + .m_SpdInfo.Fld(1).Dan, .m_SpdInfo.Fld(1).Retu).Locked = False    '品名欄は入力可
                             SpdComm.SetCellState_Editable(.spd1_Main, PI_FirstRow + .m_SpdInfo.Fld(1).Dan, .m_SpdInfo.Fld(1).Retu, True)
@@ -176,7 +176,7 @@ Partial Public Class FRM_D01_001
                 ' A hidden column keeps its value but draws it in a transparent colour.
                 ' NegativeRed is turned off with it, so negative amounts are not drawn in red.
                 Dim b_Dispitem_Value As Boolean
-                b_Dispitem_Value = g_Settei.Hyoji_ItemValue(eDispItemIdx.COLUMN_IDX_09_GENBA)
+                b_Dispitem_Value = g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_GENKA)
                 ' The cast throws if the cell is not a currency cell. The error is then caught
                 ' below and shown to the user.
                 CType(.spd1_Main.Cells(PI_FirstRow + .m_SpdInfo.Fld(17).Dan, .m_SpdInfo.Fld(17).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = b_Dispitem_Value
@@ -184,7 +184,7 @@ Partial Public Class FRM_D01_001
                 CType(.spd1_Main.Cells(PI_FirstRow + .m_SpdInfo.Fld(18).Dan, .m_SpdInfo.Fld(18).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = b_Dispitem_Value
                 .spd1_Main.Cells(PI_FirstRow + .m_SpdInfo.Fld(18).Dan, .m_SpdInfo.Fld(18).Retu).ForeColor = If(b_Dispitem_Value, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
 
-                b_Dispitem_Value = g_Settei.Hyoji_ItemValue(eDispItemIdx.COLUMN_IDX_12_SHIR_VALUE)
+                b_Dispitem_Value = g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_JUR)
                 CType(.spd1_Main.Cells(PI_FirstRow + .m_SpdInfo.Fld(12).Dan, .m_SpdInfo.Fld(12).Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).NegativeRed = b_Dispitem_Value
                 .spd1_Main.Cells(PI_FirstRow + .m_SpdInfo.Fld(12).Dan, .m_SpdInfo.Fld(12).Retu).ForeColor = If(b_Dispitem_Value, System.Drawing.Color.Black, System.Drawing.Color.Transparent)
                 ' Cell 13 follows the display setting of column 12, but only its colour is

@@ -507,9 +507,9 @@ Partial Public Class FRM_D01_001
             'ワーニングチェック
             If m_MitOld.DEN_FL = 1 OrElse m_MitOld.DEN_GAI_FL = 1 Then
                 '旧データが伝票発行済み
-                If m_MitOld.MIT_STATE <> FKDef.genmMitState.Tyu AndAlso m_Target.MIT_STATE = FKDef.genmMitState.Tyu Then
+                If m_MitOld.MIT_STATE <> FKDef.genmMitState.Mitumori AndAlso m_Target.MIT_STATE = FKDef.genmMitState.Mitumori Then
                     ' This warns only when the old record has a slip issued and this edit moves
-                    ' MIT_STATE to Tyu from any other state.
+                    ' MIT_STATE to Mitumori from any other state.
                     strWarnMsg &= "伝票発行済みのデータを失注に変更しようとしています。" & vbNewLine
                 End If
             End If
@@ -612,7 +612,7 @@ Partial Public Class FRM_D01_001
             'ワーニングチェック
             If m_MitOld.DEN_FL = 1 OrElse
                m_MitOld.DEN_GAI_FL = 1 OrElse
-               (m_MitOld.DEN_GAI_FL = 1 AndAlso m_MitOld.MIT_STATE <> FKDef.genmMitState.Tyu) Then
+               (m_MitOld.DEN_GAI_FL = 1 AndAlso m_MitOld.MIT_STATE <> FKDef.genmMitState.Mitumori) Then
                 ' Either issued flag being 1 is enough to add this warning.
                 strWarnMsg &= "伝票発行済みですので、通常は削除すべきではありません。" & vbNewLine
             End If
@@ -779,8 +779,8 @@ Partial Public Class FRM_D01_001
                 .MEMO = m_Target.MEMO
 
             '伝票発行区分
-                If m_Target.MIT_STATE = FKDef.genmMitState.Tyu Then
-                    ' Both issued flags follow MIT_STATE. Tyu sets both to 1, and any other state
+                If m_Target.MIT_STATE = FKDef.genmMitState.Mitumori Then
+                    ' Both issued flags follow MIT_STATE. Mitumori sets both to 1, and any other state
                     ' clears both, whatever the old record held.
                     .DEN_FL = 1
                     .DEN_GAI_FL = 1
@@ -806,7 +806,7 @@ Partial Public Class FRM_D01_001
 
                 '更新区分設定
                 Select Case m_Mode
-                Case FRM_COM01_001.MyMode.Add_2
+                Case MyMode.Add_2
                     ' Add_2 starts with MDATA_NO 0 and uses the quotation number as shown on
                     ' screen.
                     .MDATA_NO = 0
@@ -817,7 +817,7 @@ Partial Public Class FRM_D01_001
                     '相手先の連番
                     .CNTER_Tok = m_Toksk.CNTER
                     .KousinSiji = CLS_D01_Mit.enmKouSiji.Add
-                Case FRM_COM01_001.MyMode.Edit_2
+                Case MyMode.Edit_2
                     ' Edit_2 keeps MDATA_NO and MIT_NO from m_MitOld, so a number typed on screen
                     ' is ignored. Any mode other than Add_2 or Edit_2 leaves the keys and
                     ' KousinSiji untouched.

@@ -42,7 +42,7 @@ Partial Public Class FRM_D01_001
                 ' of the 10 blocks are read.
                 For Dan = 0 To MaxRow - .DanSuu + 1 Step .DanSuu
                     '●シリアルNoチェック
-                    iOldSeq = SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_SEQ).Dan, .Fld(CNST_SPDHBA.BM_SEQ).Retu)
+                    iOldSeq = SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(fldId.MMEI_SEQ).Dan, .Fld(fldId.MMEI_SEQ).Retu)
                     If iOldSeq = 0 Then
                         ' A zero sequence marks a block that was not loaded earlier. BD is reused
                         ' across blocks, so without this reset a new line would inherit the
@@ -73,7 +73,7 @@ Partial Public Class FRM_D01_001
                     End If
 
                     '●削除チェックボックス
-                    BD.DelChk = SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.Del).Dan, .Fld(CNST_SPDHBA.Del).Retu)
+                    BD.DelChk = SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
 
                     '●行番号(シーケンスでない連番)
                     With Me.spd1_Main.RowHeader.Cells(Dan, 0)
@@ -85,14 +85,14 @@ Partial Public Class FRM_D01_001
                     End With
 
                     '●伝区
-                    BD.DENKU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Densyu_cd).Dan, .Fld(CNST_SPDHBA.BM_Densyu_cd).Retu)
-                    BD.DENKU_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Densyu_RN).Dan, .Fld(CNST_SPDHBA.BM_Densyu_RN).Retu)
+                    BD.DENKU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                    BD.DENKU_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu)
 
                     ' Only C10, C12 and C13 use the loss checkbox. Other codes get Taisyogai
                     ' whatever the cell holds.
                     Select Case BD.DENKU_CD
                         Case "C10", "C12", "C13"
-                            If SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Loss).Dan, .Fld(CNST_SPDHBA.BM_Loss).Retu) = True Then
+                            If SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(fldId.LOSS_FL).Dan, .Fld(fldId.LOSS_FL).Retu) = True Then
                                 BD.LOSS_FL = FKDef.genmMitLossFl.Sittyu
                             Else
                                 BD.LOSS_FL = FKDef.genmMitLossFl.NotSittyu
@@ -105,7 +105,7 @@ Partial Public Class FRM_D01_001
                     ' ignored.
                     Select Case BD.DENKU_CD
                         Case "C10", "C12", "C13"
-                            If SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Juudsumi).Dan, .Fld(CNST_SPDHBA.BM_Juudsumi).Retu) = True Then
+                            If SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(fldId.JYU_SUMI_FL).Dan, .Fld(fldId.JYU_SUMI_FL).Retu) = True Then
                                 BD.JYU_SUMI_FL = FKDef.genmJyuSumiFl.JyutyuZumi
                             Else
                                 BD.JYU_SUMI_FL = FKDef.genmJyuSumiFl.MitumoriZan
@@ -115,61 +115,61 @@ Partial Public Class FRM_D01_001
                     End Select
 
                     '商品コード
-                    BD.HIN_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Shouhin_CD).Dan, .Fld(CNST_SPDHBA.BM_Shouhin_CD).Retu)
-                    BD.HIN_NM1 = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Syouhin_mei1).Dan, .Fld(CNST_SPDHBA.BM_Syouhin_mei1).Retu)
-                    BD.KIKAKU = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Kikaku).Dan, .Fld(CNST_SPDHBA.BM_Kikaku).Retu)
+                    BD.HIN_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    BD.HIN_NM1 = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
+                    BD.KIKAKU = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)
                     '▽14 20170626 出荷数量項目ワークにセット時の型誤りを修正
                     If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                        BD.IRI_SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Nyuukasuuryou1).Dan, .Fld(CNST_SPDHBA.BM_Nyuukasuuryou1).Retu)
-                        BD.CASE_SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Nyuukasuuryou2).Dan, .Fld(CNST_SPDHBA.BM_Nyuukasuuryou2).Retu)
+                        BD.IRI_SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)
+                        BD.CASE_SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)
                     End If
                     '▲14
-                    BD.G_TANKA_FL = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_gen_tanka_fl).Dan, .Fld(CNST_SPDHBA.BM_gen_tanka_fl).Retu)
-                    BD.TANKA_FL = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Tanka_fl).Dan, .Fld(CNST_SPDHBA.BM_Tanka_fl).Retu)
-                    BD.HIN_SYU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_hinsyu_cd).Dan, .Fld(CNST_SPDHBA.BM_hinsyu_cd).Retu)
-                    BD.HIN_SYU_BNR = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_hinsyu_bnr).Dan, .Fld(CNST_SPDHBA.BM_hinsyu_bnr).Retu), FKDef.genmHinSyuBnr)
-                    BD.JUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Jur).Dan, .Fld(CNST_SPDHBA.BM_Jur).Retu)
-                    BD.SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Suu).Dan, .Fld(CNST_SPDHBA.BM_Suu).Retu)
-                    BD.TANI_NM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_tani_RN).Dan, .Fld(CNST_SPDHBA.BM_tani_RN).Retu)
-                    BD.GENTANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_gentanka).Dan, .Fld(CNST_SPDHBA.BM_gentanka).Retu)
-                    BD.GEN_ZEIOFF = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_genzeioff).Dan, .Fld(CNST_SPDHBA.BM_genzeioff).Retu)
-                    BD.TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Tanka).Dan, .Fld(CNST_SPDHBA.BM_Tanka).Retu)
-                    BD.KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_KIN).Dan, .Fld(CNST_SPDHBA.BM_KIN).Retu)
-                    BD.GAI_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_GAI_TANKA).Dan, .Fld(CNST_SPDHBA.BM_GAI_TANKA).Retu)
-                    BD.GAI_KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_GAI_KIN).Dan, .Fld(CNST_SPDHBA.BM_GAI_KIN).Retu)
+                    BD.G_TANKA_FL = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu)
+                    BD.TANKA_FL = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.TANKA_FL).Dan, .Fld(fldId.TANKA_FL).Retu)
+                    BD.HIN_SYU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
+                    BD.HIN_SYU_BNR = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu), FKDef.genmHinSyuBnr)
+                    BD.JUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
+                    BD.SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                    BD.TANI_NM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu)
+                    BD.GENTANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
+                    BD.GEN_ZEIOFF = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.GEN_ZEIOFF).Dan, .Fld(fldId.GEN_ZEIOFF).Retu)
+                    BD.TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
+                    BD.KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
+                    BD.GAI_TANKA = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu)
+                    BD.GAI_KIN = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu)
                     ' Same rule as the quantity fields above: read only when this setting is on.
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        BD.SOUKO_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_souko_CD).Dan, .Fld(CNST_SPDHBA.BM_souko_CD).Retu)
-                        BD.SOUKO_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_souko_rn).Dan, .Fld(CNST_SPDHBA.BM_souko_rn).Retu)
-                        BD.Sou_JIGYOU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Sou_JIGYOU_CD).Dan, .Fld(CNST_SPDHBA.BM_Sou_JIGYOU_CD).Retu)
+                        BD.SOUKO_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                        BD.SOUKO_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu)
+                        BD.Sou_JIGYOU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.Sou_JIGYOU_CD).Dan, .Fld(fldId.Sou_JIGYOU_CD).Retu)
                     End If
 
-                    BD.SIRSK_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Syiresakicd).Dan, .Fld(CNST_SPDHBA.BM_Syiresakicd).Retu)
-                    BD.SIRSK_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Syiresakikmi).Dan, .Fld(CNST_SPDHBA.BM_Syiresakikmi).Retu)
-                    BD.BIKOU = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_bikou).Dan, .Fld(CNST_SPDHBA.BM_bikou).Retu)
+                    BD.SIRSK_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.SIRSK_CD).Dan, .Fld(fldId.SIRSK_CD).Retu)
+                    BD.SIRSK_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.SIRSK_RM).Dan, .Fld(fldId.SIRSK_RM).Retu)
+                    BD.BIKOU = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)
                     '▽12 20170623 備考2も項目としてサポート
-                    BD.BIKOU2 = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_BiKou2).Dan, .Fld(CNST_SPDHBA.BM_BiKou2).Retu)
+                    BD.BIKOU2 = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu)
                     '▲12
-                    BD.KAZEI_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_kazei_flg).Dan, .Fld(CNST_SPDHBA.BM_kazei_flg).Retu)
-                    BD.KAZEI_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_kazei_RN).Dan, .Fld(CNST_SPDHBA.BM_kazei_RN).Retu)
+                    BD.KAZEI_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+                    BD.KAZEI_RM = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
                     ' A ticked box is stored as 1, anything else as 0.
-                    If SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_kariuke).Dan, .Fld(CNST_SPDHBA.BM_kariuke).Retu) = True Then
+                    If SpdComm.GetCellValue_Boolean(Me.spd1_Main, Dan + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) = True Then
                         BD.CHECK_MK = 1
                     Else
                         BD.CHECK_MK = 0
                     End If
-                    BD.ZEIRIT = SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Zei_ritu).Dan, .Fld(CNST_SPDHBA.BM_Zei_ritu).Retu)
-                    BD.ZEIOFF = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_zeioff).Dan, .Fld(CNST_SPDHBA.BM_zeioff).Retu)
-                    BD.ZEI = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_zei).Dan, .Fld(CNST_SPDHBA.BM_zei).Retu)
+                    BD.ZEIRIT = SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                    BD.ZEIOFF = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
+                    BD.ZEI = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
                     ' Always reset to zero for every line, whatever the loaded line held.
                     BD.IKKATUZEI = Decimal.Zero
 
-                    BD.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Hin_JIGYOU_CD).Dan, .Fld(CNST_SPDHBA.BM_Hin_JIGYOU_CD).Retu)
-                    BD.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Hin_TANI_JUR).Dan, .Fld(CNST_SPDHBA.BM_Hin_TANI_JUR).Retu)
-                    BD.Hin_HIRI_SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Hin_HIRI_SUR).Dan, .Fld(CNST_SPDHBA.BM_Hin_HIRI_SUR).Retu)
-                    BD.Hin_ZAIKO_YOUHI = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Hin_ZAIKO_YOUHI).Dan, .Fld(CNST_SPDHBA.BM_Hin_ZAIKO_YOUHI).Retu), FKDef.genmZaikoYouhi)
-                    BD.Hin_GENKA_HOU = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Hin_GENKA_HOU).Dan, .Fld(CNST_SPDHBA.BM_Hin_GENKA_HOU).Retu), FKDef.genmGenkaHou)
-                    BD.Hin_HGEN_TNK_NUKI = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(CNST_SPDHBA.BM_Hin_HGEN_TNK_NUKI).Dan, .Fld(CNST_SPDHBA.BM_Hin_HGEN_TNK_NUKI).Retu)
+                    BD.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(Me.spd1_Main, Dan + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu)
+                    BD.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
+                    BD.Hin_HIRI_SUR = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.Hin_HIRI_SUR).Dan, .Fld(fldId.Hin_HIRI_SUR).Retu)
+                    BD.Hin_ZAIKO_YOUHI = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu), FKDef.genmZaikoYouhi)
+                    BD.Hin_GENKA_HOU = CType(SpdComm.GetCellValue_Integer(Me.spd1_Main, Dan + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu), FKDef.genmGenkaHou)
+                    BD.Hin_HGEN_TNK_NUKI = SpdComm.GetCellValue_Decimal(Me.spd1_Main, Dan + .Fld(fldId.Hin_HGEN_TNK_NUKI).Dan, .Fld(fldId.Hin_HGEN_TNK_NUKI).Retu)
 
                     ' Always taken from the item's unit value read just above.
                     BD.TANI_JUR = BD.Hin_TANI_JUR

@@ -174,7 +174,7 @@ Partial Public Class FRM_D01_001
             rtn = FK07.FK07_SetBikouLst(m_Bikou, cboEditor_Bikou, sMsg)
             If rtn < 0 Then Exit Sub
 
-            rtn = FK07.FK07_SetKazeiLst(FKDef.genmZeibun.ZEI_URA, m_KazeiUri, cboEditor_Kazei, sMsg)
+            rtn = FK07.FK07_SetKazeiLst(FKDef.genmZeibun.Uri, m_KazeiUri, cboEditor_Kazei, sMsg)
             If rtn < 0 Then Exit Sub
 
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''

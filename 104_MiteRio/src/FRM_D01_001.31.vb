@@ -21,12 +21,12 @@ Partial Public Class FRM_D01_001
     ''' <summary>
     ''' Builds m_MitNew.Bd for saving. It numbers new detail lines, adds the rounding remainder to
     ''' one line per tax class and rate, then adds discount and tax lines marked Add, Upd, Del or
-    ''' Skip. Returns C_RTN_OK, or C_RTN_NG with PO_ErrMsg set.
+    ''' Skip. Returns RTN_OK, or RTN_NG with PO_ErrMsg set.
     ''' </summary>
     Private Function UpdateBdList(ByRef PO_ErrMsg As String) As Integer
         '通常明細リストの作成と売上集計表の反映
 
-        UpdateBdList = C_RTN_NG
+        UpdateBdList = RTN_NG
         Dim Idx_New As Integer
         Dim Bd As CLS_D01_Mit.gtypMitBd : Bd = Nothing
         Dim DenKuCd As String = ""
@@ -215,13 +215,13 @@ Partial Public Class FRM_D01_001
 
             End If
 
-            UpdateBdList = C_RTN_OK
+            UpdateBdList = RTN_OK
 
         Catch ex As Exception
 
             Dim sTrace As New StackTrace()
             ' Frame 0 of a new StackTrace is this method, so the message ends with this class and
-            ' method name; the function still returns C_RTN_NG.
+            ' method name; the function still returns RTN_NG.
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sTrace.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & sTrace.GetFrame(0).GetMethod.Name
         End Try
 
@@ -235,7 +235,7 @@ Partial Public Class FRM_D01_001
     Private Function UpdateBdList_Nebiki(ByRef PO_nMeiSeqMax As Integer, ByRef PO_ErrMsg As String) As Integer
         '通常明細リストの作成と売上集計表の反映
 
-        UpdateBdList_Nebiki = C_RTN_NG
+        UpdateBdList_Nebiki = RTN_NG
         Dim Idx_New As Integer
         Dim Bd As CLS_D01_Mit.gtypMitBd : Bd = Nothing
         Dim DenKuCd As String = ""
@@ -348,7 +348,7 @@ Partial Public Class FRM_D01_001
                 End If
             Next
 
-            UpdateBdList_Nebiki = C_RTN_OK
+            UpdateBdList_Nebiki = RTN_OK
 
         Catch ex As Exception
 
@@ -372,11 +372,11 @@ Partial Public Class FRM_D01_001
 
             Case bgKousinType.DataInsert
                 _nRet = m_clsMit.InsertOneDenpyo(m_MitNew, m_BgKousin.MntYmd, True, m_BgKousin.ErrMsg, m_BgKousin.SaiWrnMsg)
-                If _nRet = C_RTN_OK Then
+                If _nRet = RTN_OK Then
                     m_BgKousin.Result = bgKousinResult.Ok
                     ' DenNoMsg is set only when the Saiban feature is on; otherwise it is cleared
                     ' so no number message is shown.
-                    If g_Settei.Kinou_ItemValue(CDef.Kino.Saiban) = True Then
+                    If g_Settei.Kinou_ItemValue(enmSettei_Kinou.Kinou_USE_DENNO_POPUP_HYOJI) = True Then
                         '2020/09/09 修正-s 有効にしてもらう
                         m_BgKousin.DenNoMsg = "見積No[" & m_MitNew.MIT_NO & "]で登録しました。"
                         '2020/09/09-e
@@ -398,7 +398,7 @@ Partial Public Class FRM_D01_001
                         m_BgKousin.Result = bgKousinResult.Warikomi
 
                     Case Else
-                        If _nRet <> C_RTN_OK Then
+                        If _nRet <> RTN_OK Then
                             m_BgKousin.Result = bgKousinResult.Err
                         Else
                             m_BgKousin.Result = bgKousinResult.Ok
@@ -413,7 +413,7 @@ Partial Public Class FRM_D01_001
                         m_BgKousin.Result = bgKousinResult.Warikomi
 
                     Case Else
-                        If _nRet <> C_RTN_OK Then
+                        If _nRet <> RTN_OK Then
                             m_BgKousin.Result = bgKousinResult.Err
                         Else
                             m_BgKousin.Result = bgKousinResult.Ok
@@ -464,7 +464,7 @@ Partial Public Class FRM_D01_001
 
             End If
 
-            If m_nSokudenType <> enmSokudenType.Non Then Sokuden_NoWait()
+            If m_nSokudenType <> enmSokudenType.None Then Sokuden_NoWait()
 
         Catch ex As Exception
 
@@ -497,7 +497,7 @@ Partial Public Class FRM_D01_001
     End Sub
 
     ''' <summary>
-    ''' Loops until the target program is no longer displayed. Returns C_RTN_NG if the user cancels,
+    ''' Loops until the target program is no longer displayed. Returns RTN_NG if the user cancels,
     ''' PI_SyoriNm is empty, or the check reports any other code.
     ''' </summary>
     Private Function CheckHyojiPG(PI_TargetPgId As String,
@@ -510,7 +510,7 @@ Partial Public Class FRM_D01_001
         Dim _nRet0 As Integer
         Dim sYesNo As DialogResult
 
-        CheckHyojiPG = C_RTN_NG
+        CheckHyojiPG = RTN_NG
 
         Try
             PO_ErrMsg = ""
@@ -521,7 +521,7 @@ Partial Public Class FRM_D01_001
                 _nRet0 = FK01_FncCheckHyojiPG(PI_TargetPgId, hWnd, PO_ErrMsg)
 
                 Select Case _nRet0
-                    Case C_RTN_OK
+                    Case RTN_OK
                         Exit Do
 
                     Case 15 '表示中
@@ -553,7 +553,7 @@ Partial Public Class FRM_D01_001
 
             Loop Until 1 = 0
 
-            CheckHyojiPG = C_RTN_OK
+            CheckHyojiPG = RTN_OK
 
         Catch ex As Exception
 
@@ -638,10 +638,9 @@ Partial Public Class FRM_D01_001
 
             Select Case m_BgKick_WithWait.TaskType
 
-                Case bgKickType.BeforeRelease
-                Case bgKickType.Root_Event
-                Case bgKickType.EventLink
-                Case bgKickType.SageZaiko
+                Case bgKickType.Empty
+                Case bgKickType.Sokuden
+                Case bgKickType.Mst_NoWait
 
             End Select
 

@@ -70,12 +70,12 @@ Partial Public Class FRM_D01_001
         Dim strMsg As String = ""
         Try
             Select Case m_BgKousin.Result
-                Case bgKousinResult.Success, bgKousinResult.Warning
+                Case bgKousinResult.Ok, bgKousinResult.Warikomi
 
                     If m_BgKousin.TaskType = bgKousinType.DataInsert Then
                         '複写増加計上モードで正常終了した場合
 
-                        If m_bCopyAddExMode AndAlso m_BgKousin.Result = bgKousinResult.Success Then
+                        If m_bCopyAddExMode AndAlso m_BgKousin.Result = bgKousinResult.Ok Then
                             If MessageBox.Show("複写元の伝票を削除しますか？" & ControlChars.CrLf _
                                 & ControlChars.CrLf & "（｢はい｣を押した場合は、複写元の伝票を削除モードで自動表示" & ControlChars.CrLf _
                                 & "　しますので、そこで[更新]ボタンを押せば削除されます。）", _
@@ -99,7 +99,7 @@ Partial Public Class FRM_D01_001
 
                             ' On Warning, the default date and MDATA_NO keep their previous
                             ' values.
-                            If m_BgKousin.Result = bgKousinResult.Success Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
                                 m_KjnDate.DefaultDenYmd = m_MitNew.DEN_YMD
 
                                 '新規追加後は必ず T_MIT_HEADのデータは存在しないため、
@@ -108,7 +108,7 @@ Partial Public Class FRM_D01_001
 
                             '2019/07/19 柔軟化対応
                             If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
-                                If m_BgKousin.Result = bgKousinResult.Success Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     '成功（警告なし）の場合は次の見積Noを表示
                                     '2019/06/24 複写増加計上機能追加
                                     txtMitNo.Text = CStr(CInt(m_MitNew.MIT_NO) + 1)
@@ -195,7 +195,7 @@ Partial Public Class FRM_D01_001
             ' estimate number box.
             If m_bAutoDenpyoBox Then
                 '更新を行って且つ、自動検索がONになっている場合、伝票検索モードで表示後、検索処理を行う
-                If m_BgKousin.Result = bgKousinResult.Success Then
+                If m_BgKousin.Result = bgKousinResult.Ok Then
                     If m_Mode = MyMode.Edit_1 OrElse _
                        m_Mode = MyMode.Delete_1 Then
 
@@ -709,7 +709,7 @@ Partial Public Class FRM_D01_001
                             ' The header is shrunk only while it is visible and the mode is not
                             ' None, Add_1, Edit_1 or Delete_1.
                             If grpHd.Visible AndAlso _
-                              m_Mode <> MyMode.None AndAlso _
+                              m_Mode <> MyMode.InitErr AndAlso _
                               m_Mode <> MyMode.Add_1 AndAlso _
                               m_Mode <> MyMode.Edit_1 AndAlso _
                               m_Mode <> MyMode.Delete_1 Then

@@ -575,8 +575,8 @@ Partial Public Class FRM_D01_001
                 Call SetSelectedIndex_CboTaxProcFl(genmTaxProcFl.SeiqSoto)    'ComboBox
                 m_Target.Initialize()
 
-                ' Ng_Sno is the one failure code that shows no message here.
-                If ret <> Com01Def.Com01Err.Ng_Sno Then
+                ' Inv (no such quotation) is the one failure code that shows no message here.
+                If ret <> Com01Def.Com01Err.Inv Then
                     MessageBox.Show(wkMSG, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             End If

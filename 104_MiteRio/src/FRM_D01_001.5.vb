@@ -97,7 +97,7 @@ Partial Public Class FRM_D01_001
                             ' Cleared right after the code is set from the search, so the
                             ' Validating handler does not query the same code again when focus
                             ' leaves.
-                            DirectCast(sender, Ctl_Com_S_TextBox).Modified = False '比較基準無い値を更新
+                            DirectCast(sender, Ctl_GcColorText).Modified = False '比較基準無い値を更新
                             Me.txtNounyuKigenNm.Text = .BNR_NM
                         End With
                     End If
@@ -154,7 +154,7 @@ Partial Public Class FRM_D01_001
                             Me.txtTorihikiCd.Text = .BNR_CD
                             ' Same rule as the other code boxes: the searched code must not count
                             ' as an edit, or Validating would look it up again.
-                            DirectCast(sender, Ctl_Com_S_TextBox).Modified = False  '比較基準無い値を更新
+                            DirectCast(sender, Ctl_GcColorText).Modified = False  '比較基準無い値を更新
                             Me.txtTorihikiNm.Text = .BNR_NM
                         End With
                     End If
@@ -209,7 +209,7 @@ Partial Public Class FRM_D01_001
                             Me.txtNounyuBasyoCd.Text = .BNR_CD
                             ' Marked unmodified so the Validating lookup does not repeat for the
                             ' code just chosen.
-                            DirectCast(sender, Ctl_Com_S_TextBox).Modified = False  '比較基準無い値を更新
+                            DirectCast(sender, Ctl_GcColorText).Modified = False  '比較基準無い値を更新
                             Me.txtNounyuBasyoNm.Text = .BNR_NM
                         End With
                     End If
@@ -262,7 +262,7 @@ Partial Public Class FRM_D01_001
                             Me.txtYukoKigenCd.Text = .BNR_CD
                             ' Marked unmodified so the Validating lookup does not repeat for the
                             ' code just chosen.
-                            DirectCast(sender, Ctl_Com_S_TextBox).Modified = False  '比較基準無い値を更新
+                            DirectCast(sender, Ctl_GcColorText).Modified = False  '比較基準無い値を更新
                             Me.txtYukoKigenNm.Text = .BNR_NM
                         End With
                     End If
@@ -502,7 +502,7 @@ Partial Public Class FRM_D01_001
                             Me.txtTekiCd.Text = .TEKI_CD
                             ' Marked unmodified so the Validating lookup does not repeat for the
                             ' code just chosen. Both remark names come from the same record.
-                            DirectCast(sender, Ctl_Com_S_TextBox).Modified = False  '比較基準無い値を更新
+                            DirectCast(sender, Ctl_GcColorText).Modified = False  '比較基準無い値を更新
                             Me.txtTekiNm1.Text = .TEKI_NM1
                             Me.txtTekiNm2.Text = .TEKI_NM2
                         End With

@@ -177,22 +177,22 @@ Partial Public Class FRM_D01_001
 
                                 With m_SpdInfo
                                     '   電区画の値取得
-                                    s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_DENKU).Dan, .Fld(D_SPR_DENKU).Retu)
+                                    s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                     ' The index is taken from the row's denku cell before the
                                     ' dialog opens. An index outside m_DenkuMit fails at the
                                     ' multiply after the dialog and ends in the Catch.
                                     i_DenkuCdIdx = FK07.FK07_GetDenkuIdx(m_DenkuMit, s_DenkuCd)
                                     '   品名の値取得
-                                    s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_HINMEI).Dan, .Fld(D_SPR_HINMEI).Retu)
+                                    s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                                     '   数量の値取得
-                                    d_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(D_SPR_SURYOU).Dan, .Fld(D_SPR_SURYOU).Retu)
+                                    d_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                                     '   単価符号区分の値取得
-                                    s_TnkFuguoKbn = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_TNKFUGOU).Dan, .Fld(D_SPR_TNKFUGOU).Retu)
+                                    s_TnkFuguoKbn = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.TANKA_FL).Dan, .Fld(fldId.TANKA_FL).Retu)
                                     '   給量の値取得
-                                    d_Kyuryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(D_SPR_KYURYOU).Dan, .Fld(D_SPR_KYURYOU).Retu)
+                                    d_Kyuryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
                                     '   入目の値取得
                                     If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                                        d_Iriryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(D_SPR_IRIME).Dan, .Fld(D_SPR_IRIME).Retu)
+                                        d_Iriryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)
                                     End If
 
                                     '-----------------------------
@@ -234,20 +234,20 @@ Partial Public Class FRM_D01_001
 
                                 With m_SpdInfo
                                     '   電区画の値取得
-                                    s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_DENKU).Dan, .Fld(D_SPR_DENKU).Retu)
+                                    s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                     i_DenkuCdIdx = FK07.FK07_GetDenkuIdx(m_DenkuMit, s_DenkuCd)
                                     '   品名の値取得
-                                    s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_HINMEI).Dan, .Fld(D_SPR_HINMEI).Retu)
+                                    s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                                     '   数量の値取得
-                                    d_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(D_SPR_SURYOU).Dan, .Fld(D_SPR_SURYOU).Retu)
+                                    d_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                                     '   入目の値取得
                                     If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                                        d_Iriryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(D_SPR_IRIME).Dan, .Fld(D_SPR_IRIME).Retu)
+                                        d_Iriryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)
                                     End If
                                     '   給量の値取得
-                                    d_Kyuryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(D_SPR_KYURYOU).Dan, .Fld(D_SPR_KYURYOU).Retu)
+                                    d_Kyuryo = SpdComm.GetCellValue_Decimal(spd1_Main, i_DanTop + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
                                     '   単価符号区分の値取得
-                                    s_TnkFuguoKbn = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_TNKFUGOU).Dan, .Fld(D_SPR_TNKFUGOU).Retu)
+                                    s_TnkFuguoKbn = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.TANKA_FL).Dan, .Fld(fldId.TANKA_FL).Retu)
 
                                     '-----------------------------
                                     '   売上単価ダイアログ表示
@@ -288,10 +288,10 @@ Partial Public Class FRM_D01_001
 
                             With m_SpdInfo
                                 '   電区画の値取得
-                                s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_DENKU).Dan, .Fld(D_SPR_DENKU).Retu)
+                                s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 i_DenkuCdIdx = FK07.FK07_GetDenkuIdx(m_DenkuMit, s_DenkuCd)
                                 '   品名の値取得
-                                s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_HINMEI).Dan, .Fld(D_SPR_HINMEI).Retu)
+                                s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
 
                                 '-----------------------------
                                 '   売上単価照会ダイアログ表示
@@ -309,7 +309,7 @@ Partial Public Class FRM_D01_001
                                         txtEditorNum.Modified = False
 
                                         '   単価符号区分を更新
-                                        Call SpdComm.SetCellValue_String(spd1_Main, i_DanTop + m_SpdInfo.Fld(D_SPR_TNKFUGOU).Dan, m_SpdInfo.Fld(D_SPR_TNKFUGOU).Retu, s_TnkFuguoKbn, False)
+                                        Call SpdComm.SetCellValue_String(spd1_Main, i_DanTop + m_SpdInfo.Fld(fldId.TANKA_FL).Dan, m_SpdInfo.Fld(fldId.TANKA_FL).Retu, s_TnkFuguoKbn, False)
 
                                         SpdInput_On_TankaFl(i_DanTop, m_MeisaiInput_Hin, False, False)
                                     End If
@@ -324,10 +324,10 @@ Partial Public Class FRM_D01_001
 
                             With m_SpdInfo
                                 '   電区画の値取得
-                                s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_DENKU).Dan, .Fld(D_SPR_DENKU).Retu)
+                                s_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 i_DenkuCdIdx = FK07.FK07_GetDenkuIdx(m_DenkuMit, s_DenkuCd)
                                 '   品名の値取得
-                                s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(D_SPR_HINMEI).Dan, .Fld(D_SPR_HINMEI).Retu)
+                                s_Hinmei = SpdComm.GetCellValue_String(spd1_Main, i_DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
 
                                 '-----------------------------
                                 '   売上単価照会ダイアログ表示
@@ -345,7 +345,7 @@ Partial Public Class FRM_D01_001
                                         txtEditorNum.Modified = False
 
                                         '   単価符号区分を更新
-                                        Call SpdComm.SetCellValue_String(spd1_Main, i_DanTop + m_SpdInfo.Fld(D_SPR_TNKFUGOU).Dan, m_SpdInfo.Fld(D_SPR_TNKFUGOU).Retu, s_TnkFuguoKbn, False)
+                                        Call SpdComm.SetCellValue_String(spd1_Main, i_DanTop + m_SpdInfo.Fld(fldId.TANKA_FL).Dan, m_SpdInfo.Fld(fldId.TANKA_FL).Retu, s_TnkFuguoKbn, False)
 
                                         SpdInput_On_TankaFl(i_DanTop, m_MeisaiInput_Hin, False, False)
                                     End If
@@ -411,11 +411,11 @@ Partial Public Class FRM_D01_001
         Call SpdComm2.GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, iFldCol, iIdx)
 
         Select Case iFldCol
-            Case D_SPR_DELCHK   '削除チェック
+            Case fldId.DelChk   '削除チェック
                 Call SpdInput_On_DelChk(iIdx)
                 Call ChangeKosinBtnStateToCanUse()  '更新ボタンを有効にする
 
-            Case D_SPR_LOSSCHK  'ロスチェック
+            Case fldId.LOSS_FL  'ロスチェック
                 Call SpdInput_On_LossChk(iIdx)
                 Call ChangeKosinBtnStateToCanUse()  '更新ボタンを有効にする
             ' Fields 3 and 23 only enable the update button, and field 2 does nothing.
@@ -638,7 +638,7 @@ Partial Public Class FRM_D01_001
             ' rather than staying on the old one.
             Call HideEditor(True)
 
-            With m_SpdInfo.Fld(D_SPR_HINMEI)
+            With m_SpdInfo.Fld(fldId.HIN_NM1)
                 '   品名列にカーソル・編集コントロールを移動
 
                 Call ShowEditor(i_DanTop + .Dan, .Retu, True, False)
@@ -717,7 +717,7 @@ Partial Public Class FRM_D01_001
 
             Call HideEditor(True)
 
-            With m_SpdInfo.Fld(D_SPR_HINMEI)
+            With m_SpdInfo.Fld(fldId.HIN_NM1)
                 '   品名列にカーソル・編集コントロールを移動
                 Call ShowEditor(i_DanTop + .Dan, .Retu, True, False)
             End With
@@ -767,11 +767,11 @@ Partial Public Class FRM_D01_001
                 For i_DanTop = 0 To (iEndRow - m_SpdInfo.DanSuu) + 1 Step m_SpdInfo.DanSuu
                     ' Records whose delete check is not editable are skipped entirely, keeping
                     ' their colour and lock state.
-                    If SpdComm.GetCellState_Editable(spd1_Main, i_DanTop + .Fld(D_SPR_DELCHK).Dan, .Fld(D_SPR_DELCHK).Retu) = True Then
+                    If SpdComm.GetCellState_Editable(spd1_Main, i_DanTop + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                         '   削除チェックが編集可の行でのみ動作する
 
                         Call SpdComm.SetCellValue_Boolean(
-                            spd1_Main, i_DanTop + .Fld(D_SPR_DELCHK).Dan, .Fld(D_SPR_DELCHK).Retu, True, blnChange)
+                            spd1_Main, i_DanTop + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True, blnChange)
 
                         If blnChange Then
                             '   削除チェックがONにできた場合は、
@@ -783,18 +783,18 @@ Partial Public Class FRM_D01_001
 
                                 ' Locking starts one column right of the delete check, so the
                                 ' check column itself stays editable.
-                                For iCol As Integer = .Fld(D_SPR_DELCHK).Retu + 1 To _
+                                For iCol As Integer = .Fld(fldId.DelChk).Retu + 1 To _
                                     .ColCnt_Dsp - 1
 
                                     Call SpdComm.SetCellState_Editable(spd1_Main, iDan, iCol, False)
                                 Next
                             Next
-                            spd1_Main.Cells(i_DanTop + .Fld(D_SPR_AREA).Dan, .Fld(D_SPR_AREA).Retu).Locked = True
+                            spd1_Main.Cells(i_DanTop + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu).Locked = True
 
                             ' The colour covers the same block the loop locked, running from the
                             ' column after the delete check to ColCnt_Dsp - 1 across all DanSuu
                             ' rows.
-                            spd1_Main.Cells(i_DanTop, .Fld(D_SPR_DELCHK).Retu + 1,
+                            spd1_Main.Cells(i_DanTop, .Fld(fldId.DelChk).Retu + 1,
                                             i_DanTop + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor
                         End If
                     End If
@@ -808,7 +808,7 @@ Partial Public Class FRM_D01_001
 
             ' i_DanTop still holds the loop variable's value after the loop ended, which is one
             ' DanSuu step past the last record processed (8 in the RowAdd example above).
-            With m_SpdInfo.Fld(D_SPR_HINMEI)
+            With m_SpdInfo.Fld(fldId.HIN_NM1)
                 '   品名列の最終行にカーソル・編集コントロールを移動
                 Call ShowEditor(i_DanTop + .Dan, .Retu, True, False)
             End With

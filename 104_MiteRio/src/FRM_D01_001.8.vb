@@ -592,7 +592,7 @@ Partial Public Class FRM_D01_001
 
             With m_SpdInfo
 
-                ' Each record spans two grid rows (Dan 0 and 1). Check and TorokuCheck use RowSpan
+                ' Each record spans two grid rows (Dan 0 and 1). DelChk and LOSS_FL use RowSpan
                 ' 2 to cover both rows.
                 .DanSuu = 2
                 .ColCnt_Dsp = 0
@@ -625,124 +625,124 @@ Partial Public Class FRM_D01_001
                         .CanEditAsNewRow = False
 
                         Select Case i
-                            Case fldId.Check
+                            Case fldId.DelChk
                                 .Retu = 0 : .Dan = 0 : .RowSpan = 2 : .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
 
-                            ' Like Check, this column is skipped, but unlike Check it stays
+                            ' Like DelChk, this column is skipped, but unlike DelChk it stays
                             ' editable on a new row.
-                            Case fldId.TorokuCheck
+                            Case fldId.LOSS_FL
                                 .Retu = 1 : .Dan = 0 : .RowSpan = 2 : .IsSkip = True
                                 .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
 
-                            Case fldId.MitNo
+                            Case fldId.DENKU_RM
                                 .Retu = 2 : .Dan = 0 'NOTE:納品,見積共通
                                 ' The new-row value matches the cell style: False for check boxes,
                                 ' "" for text and 0D for numeric styles.
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True
 
-                            Case fldId.TokuCheck
+                            Case fldId.JYU_SUMI_FL
                                 .Retu = 2 : .Dan = 1 : .IsSkip = True 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False : .CanEditAsNewRow = True
 
-                            Case fldId.TokuCd
+                            Case fldId.HIN_CD
                                 .Retu = 3 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True
 
-                            Case fldId.TokuNm1
+                            Case fldId.HIN_NM1
                                 .Retu = 3 : .Dan = 1 : .ColSpan = 2 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.DenYmd
+                            Case fldId.KIKAKU
                                 .Retu = 4 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.TidkaCd
+                            Case fldId.G_TANKA_FL
                                 .Retu = 5 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
 
-                            Case fldId.Nm
+                            Case fldId.TANKA_FL
                                 .Retu = 5 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT_MID : .ValueAsNewRow = ""
 
-                            Case fldId.Kin
+                            Case fldId.IRI_SUR
                                 .Retu = 6 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
 
-                            Case fldId.Tanka
+                            Case fldId.CASE_SUR
                                 .Retu = 6 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
 
-                            Case fldId.Jitu
+                            Case fldId.JUR
                                 .Retu = 7 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
 
-                            Case fldId.PaternNm
+                            Case fldId.JUR_TANI_NM
                                 .Retu = 8 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.Sur
+                            Case fldId.SUR
                                 .Retu = 7 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
 
-                            Case fldId.PaternSu
+                            Case fldId.TANI_NM
                                 .Retu = 8 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.GaiTanka
+                            Case fldId.GAI_TANKA
                                 .Retu = 9 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_GAI_TANKA : .ValueAsNewRow = 0D
 
-                            Case fldId.GaiKin
+                            Case fldId.GAI_KIN
                                 .Retu = 9 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_GAI_KIN : .ValueAsNewRow = 0D
 
-                            Case fldId.GenTanka
+                            Case fldId.GENTANKA
                                 .Retu = 10 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_GEN_TANKA : .ValueAsNewRow = 0D
 
-                            Case fldId.GenKin
+                            Case fldId.GEN_ZEIOFF
                                 .Retu = 11 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_GENKA : .ValueAsNewRow = 0D
 
-                            Case fldId.Siiresaki
+                            Case fldId.TANKA
                                 .Retu = 10 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
 
-                            Case fldId.Remarks
+                            Case fldId.KIN
                                 .Retu = 11 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
 
-                            Case fldId.tanto
+                            Case fldId.BIKOU
                                 .Retu = 12 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True
 
-                            Case fldId.kakudo
+                            Case fldId.BIKOU2
                                 .Retu = 12 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = "" : .CanEditAsNewRow = True
 
-                            Case fldId.Notening
+                            Case fldId.CHECK_MK
                                 .Retu = 13 : .Dan = 0  'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_CHK : .ValueAsNewRow = False : .CanEditAsNewRow = True
 
-                            Case fldId.VesselNoTrackingNumber
+                            Case fldId.KAZEI_RM
                                 .Retu = 13 : .Dan = 1  'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.JDENo
+                            Case fldId.SIRSK_CD
                                 .Retu = 14 : .Dan = 0  'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.SPArefNo
+                            Case fldId.SIRSK_RM
                                 .Retu = 14 : .Dan = 1  'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.NounyusakiNm
+                            Case fldId.SOUKO_CD
                                 .Retu = 15 : .Dan = 0 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.Maker_PartNoOrItemDescription
+                            Case fldId.SOUKO_RM
                                 .Retu = 15 : .Dan = 1 'NOTE:納品,見積共通
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
@@ -755,7 +755,7 @@ Partial Public Class FRM_D01_001
                         End Select
 
                         ' The displayed column count is the widest right edge seen so far; for
-                        ' TokuNm1, Retu 3 plus ColSpan 2 gives 5. ColCnt_All is raised along with
+                        ' HIN_NM1, Retu 3 plus ColSpan 2 gives 5. ColCnt_All is raised along with
                         ' it here and is extended later by the hidden columns.
                         If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
                             m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
@@ -796,69 +796,69 @@ Partial Public Class FRM_D01_001
 
                         Select Case i
 
-                            Case fldId.TorihikisakiCd
+                            Case fldId.HIN_SYU_CD
                                 .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
 
-                            Case fldId.NounyusakiCd
+                            Case fldId.HIN_SYU_BNR
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.Jyukakudo
+                            Case fldId.MMEI_SEQ
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.Toksk1
+                            Case fldId.DENKU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.NounyusakiNmKana
+                            Case fldId.Sou_JIGYOU_CD
                                 .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = 0
 
-                            Case fldId.ZeiCalc
+                            Case fldId.KAZEI_CD
                                 .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmZeiRitKbn.Common
 
-                            Case fldId.ZeiKin
+                            Case fldId.ZEIRIT
                                 .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
 
-                            Case fldId.Nebiki
+                            Case fldId.ZEIRIT_KBN
                                 .CellStyleNm = C_STYLENAME_KIN : .ValueAsNewRow = 0D
 
-                            Case fldId.Rate
+                            Case fldId.ZEIOFF
 
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.genkanRate
+                            Case fldId.ZEI
 
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.Maker_ItemNo
+                            Case fldId.Hin_JIGYOU_CD
 
                                 .CellStyleNm = C_STYLENAME_TEXT : .ValueAsNewRow = ""
 
-                            Case fldId.LotFl
+                            Case fldId.Hin_LOT_FL
 
                                 .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmLotFl.Normal
 
-                            Case fldId.LotTeisu
+                            Case fldId.Hin_TANI_JUR
 
                                 .CellStyleNm = C_STYLENAME_JUR : .ValueAsNewRow = 0D
 
-                            Case fldId.MinLot
+                            Case fldId.Hin_HIRI_SUR
 
                                 .CellStyleNm = C_STYLENAME_SUR : .ValueAsNewRow = 0D
 
-                            Case fldId.ZaikoYouhi
+                            Case fldId.Hin_ZAIKO_YOUHI
 
                                 .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmZaikoYouhi.NotNeed
 
-                            Case fldId.GenkaHou
+                            Case fldId.Hin_GENKA_HOU
 
                                 .CellStyleNm = C_STYLENAME_INTEGER : .ValueAsNewRow = genmGenkaHou.StandardCost
 
-                            Case fldId.StdGenTanka
+                            Case fldId.Hin_HGEN_TNK_NUKI
                                 .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
 
-                            Case fldId.btaiTanka
+                            Case fldId.GenTnk_Standard
                                 .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
 
-                            Case fldId.Both_KakakuCode
+                            Case fldId.GenTnk_ZaikoTnk
                                 .CellStyleNm = C_STYLENAME_TANKA : .ValueAsNewRow = 0D
 
                             ' As above, an unmatched hidden index returns -255 and leaves the

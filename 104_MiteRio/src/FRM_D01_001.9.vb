@@ -26,7 +26,7 @@ Partial Public Class FRM_D01_001
 
         ' The return value starts as the error code, so any exception returns C_ERR_SYORI and only
         ' a run that reaches the end returns C_ERR_OK.
-        ShrinkHeaderPanel = FKCom.C_ERR_SYORI
+        ShrinkHeaderPanel = RTN_ERR
         Dim ctl As New Windows.Forms.Control
         Dim pnl As New Windows.Forms.Control
         Dim bl_IsVisible As Boolean
@@ -84,7 +84,7 @@ Partial Public Class FRM_D01_001
 
             'システム領域-20100420-------------------------------------->>>>>
             '戻り値設定
-            ShrinkHeaderPanel = FKCom.C_ERR_OK
+            ShrinkHeaderPanel = RTN_OK
             'システム領域-20100420--------------------------------------<<<<<
 
 
@@ -114,7 +114,7 @@ Partial Public Class FRM_D01_001
     Private Function DispSetting_By_DenpyoKinou(ByRef PO_ErrMsg As String) As Integer
 
         ' As in ShrinkHeaderPanel, only a run that completes returns C_ERR_OK.
-        DispSetting_By_DenpyoKinou = FKCom.C_ERR_SYORI
+        DispSetting_By_DenpyoKinou = RTN_ERR
 
         Try
 
@@ -157,7 +157,7 @@ Partial Public Class FRM_D01_001
 
             End With
 
-            DispSetting_By_DenpyoKinou = FKCom.C_ERR_OK
+            DispSetting_By_DenpyoKinou = RTN_OK
 
         Catch exc As Exception
             '例外が発生した時の処理
@@ -188,7 +188,7 @@ Partial Public Class FRM_D01_001
         ' Skip settings here only ever switch TabStop off or IsSkip on, never back. Anything
         ' already skipped, including the unlicensed columns, stays skipped whatever the call
         ' order.
-        SkipSetting_By_C11_KOUMOKU = FKCom.C_ERR_SYORI
+        SkipSetting_By_C11_KOUMOKU = RTN_ERR
 
         Dim iRtn As Integer
         Dim ds_Dummy As DataSet = Nothing
@@ -240,7 +240,7 @@ Partial Public Class FRM_D01_001
                     If iRtn <> Com01Def.Com01Err.Ok Then
                         If iRtn = Com01Def.Com01Err.Inv Then
                             '共通項目スキップの設定がテーブルに格納されていない
-                            SkipSetting_By_C11_KOUMOKU = FKCom.C_ERR_OK
+                            SkipSetting_By_C11_KOUMOKU = RTN_OK
                             ' With no rows at either level, nothing is skipped and the call still
                             ' succeeds.
                             Exit Function
@@ -369,7 +369,7 @@ Partial Public Class FRM_D01_001
 
             'システム領域-20100420-------------------------------------->>>>>
             '戻り値設定
-            SkipSetting_By_C11_KOUMOKU = FKCom.C_ERR_OK
+            SkipSetting_By_C11_KOUMOKU = RTN_OK
             'システム領域-20100420--------------------------------------<<<<<
 
 

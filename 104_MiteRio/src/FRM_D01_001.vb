@@ -27,6 +27,8 @@ Partial Public Class FRM_D01_001
     Friend WithEvents lblNounyuGotantou_Sama As Label
 
     Private Const C_GAMEN_NAME As String = "見積入力"   '画面表示上でのタイトル
+    Private Const C_CLASS_NAME As String = "FRM_D01_001"   'エラーメッセージ用のクラス名
+    Private Const RTN_NG_CANCEL As Integer = 100           '在庫ボックス（FK13.ShowSansyo）のキャンセル戻り
 
     Private Const C_HD_PANEL_HEIGHT As Integer = 21
     Private Const C_SPD_DANSUU_ONELINE As Integer = 2

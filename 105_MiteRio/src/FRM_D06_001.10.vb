@@ -170,57 +170,57 @@ Partial Public Class FRM_D06_001
                             Case "DENKU_CD"
                                 ' Grid columns are not changed here. Only the IsSkip flag in
                                 ' m_SpdInfo is set for each listed column.
-                                m_SpdInfo.Fld(D06_Main.DENKU_CD).IsSkip = True
+                                m_SpdInfo.Fld(fldId.DENKU_CD).IsSkip = True
                             Case "SYUKKA_FL"
-                                m_SpdInfo.Fld(D06_Main.SYUKKA_FL).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SYUKKA_FL).IsSkip = True
                             Case "HIN_NM1"
-                                m_SpdInfo.Fld(D06_Main.HIN_NM1).IsSkip = True
+                                m_SpdInfo.Fld(fldId.HIN_NM1).IsSkip = True
                             Case "KIKAKU"
-                                m_SpdInfo.Fld(D06_Main.KIKAKU).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KIKAKU).IsSkip = True
                             Case "SOUKO_CD"
-                                m_SpdInfo.Fld(D06_Main.SOUKO_CD).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SOUKO_CD).IsSkip = True
                             Case "LOT_NO"
-                                m_SpdInfo.Fld(D06_Main.LOT_NO).IsSkip = True
+                                m_SpdInfo.Fld(fldId.LOT_NO).IsSkip = True
                             Case "MEI_NOUKI_YMD"
-                                m_SpdInfo.Fld(D06_Main.MEI_NOUKI_YMD).IsSkip = True
+                                m_SpdInfo.Fld(fldId.NOUKI_YMD).IsSkip = True
                             Case "SELL_BY_YMD"
-                                m_SpdInfo.Fld(D06_Main.SELL_BY_YMD).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SELL_BY_YMD).IsSkip = True
                             Case "IRI_SUR"
-                                m_SpdInfo.Fld(D06_Main.IRI_SUR).IsSkip = True
+                                m_SpdInfo.Fld(fldId.IRI_SUR).IsSkip = True
                             Case "CASE_SUR"
-                                m_SpdInfo.Fld(D06_Main.CASE_SUR).IsSkip = True
+                                m_SpdInfo.Fld(fldId.CASE_SUR).IsSkip = True
                             Case "G_TANKA_FL"
-                                m_SpdInfo.Fld(D06_Main.G_TANKA_FL).IsSkip = True
+                                m_SpdInfo.Fld(fldId.G_TANKA_FL).IsSkip = True
                             Case "TANKA_FL"
-                                m_SpdInfo.Fld(D06_Main.TANKA_FL).IsSkip = True
+                                m_SpdInfo.Fld(fldId.TANKA_FL).IsSkip = True
                             Case "JUR"
-                                m_SpdInfo.Fld(D06_Main.JUR).IsSkip = True
+                                m_SpdInfo.Fld(fldId.JUR).IsSkip = True
                             Case "SUR"
-                                m_SpdInfo.Fld(D06_Main.SUR).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SUR).IsSkip = True
                             Case "TANI_NM"
-                                m_SpdInfo.Fld(D06_Main.TANI_NM).IsSkip = True
+                                m_SpdInfo.Fld(fldId.TANI_NM).IsSkip = True
                             Case "GENTANKA"
-                                m_SpdInfo.Fld(D06_Main.GENTANKA).IsSkip = True
+                                m_SpdInfo.Fld(fldId.GENTANKA).IsSkip = True
                             Case "TANKA"
-                                m_SpdInfo.Fld(D06_Main.TANKA).IsSkip = True
+                                m_SpdInfo.Fld(fldId.TANKA).IsSkip = True
                             Case "GENKA"
-                                m_SpdInfo.Fld(D06_Main.GENKA).IsSkip = True
+                                m_SpdInfo.Fld(fldId.GEN_ZEIOFF).IsSkip = True
                             Case "KIN"
-                                m_SpdInfo.Fld(D06_Main.KIN).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KIN).IsSkip = True
                             Case "GAI_TANKA"
-                                m_SpdInfo.Fld(D06_Main.GAI_TANKA).IsSkip = True
+                                m_SpdInfo.Fld(fldId.GAI_TANKA).IsSkip = True
                             Case "GAI_KIN"
-                                m_SpdInfo.Fld(D06_Main.GAI_KIN).IsSkip = True
+                                m_SpdInfo.Fld(fldId.GAI_KIN).IsSkip = True
                             Case "SIRSK_CD"
-                                m_SpdInfo.Fld(D06_Main.SIRSK_CD).IsSkip = True
+                                m_SpdInfo.Fld(fldId.SIRSK_CD).IsSkip = True
                             Case "BIKOU"
                                 ' One BIKOU setting covers both remark columns.
-                                m_SpdInfo.Fld(D06_Main.BIKOU1).IsSkip = True
-                                m_SpdInfo.Fld(D06_Main.BIKOU2).IsSkip = True
+                                m_SpdInfo.Fld(fldId.BIKOU).IsSkip = True
+                                m_SpdInfo.Fld(fldId.BIKOU2).IsSkip = True
                             Case "CHECK_MK"
-                                m_SpdInfo.Fld(D06_Main.CHECK_MK).IsSkip = True
+                                m_SpdInfo.Fld(fldId.CHECK_MK).IsSkip = True
                             Case "KAZEI_CD"
-                                m_SpdInfo.Fld(D06_Main.KAZEI_CD).IsSkip = True
+                                m_SpdInfo.Fld(fldId.KAZEI_CD).IsSkip = True
 
                             Case "IKKATUZEI"
                                 txtZeiSum.TabStop = False
@@ -344,7 +344,7 @@ Partial Public Class FRM_D06_001
             Next
 
             'スプレッドの外貨単価列の表示設定
-            With m_SpdInfo.Fld(D06_Main.GAI_TANKA)
+            With m_SpdInfo.Fld(fldId.GAI_TANKA)
                 ' Only the foreign unit-price column is toggled here. The GAI_KIN column is left
                 ' as it is.
                 Me.spd1_Main.Columns(.Retu).Visible = bGaikokuFl

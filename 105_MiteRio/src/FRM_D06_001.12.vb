@@ -140,7 +140,7 @@ Partial Public Class FRM_D06_001
 
 
                 'スペシャル入力が使用可である場合
-                If g_Settei.Kinou_ItemValue(F06_iItem.TANKA_SPC) Then
+                If g_Settei.Kinou_ItemValue(enmSettei_Kinou.Kinou_AUTO_TANKABOX) Then
 
                     ' Tag holds the item ID that SetEditor stored. The check also needs Focused,
                     ' so when PI_EditorFocus is False, or focus was not taken, the automatic
@@ -228,14 +228,14 @@ Partial Public Class FRM_D06_001
 
             Dim sDB_Tani As String = ""
 
-            ' This is read for every cell, but only the MST_NM case uses it, to decide the
+            ' This is read for every cell, but only the HIN_NM1 case uses it, to decide the
             ' reference button.
             sDB_Tani = SpdComm.GetCellValue_String(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(38).Dan, m_SpdInfo.Fld(38).Retu)
 
 
             Select Case iItemID
 
-                Case gColNoDENKU_CD
+                Case fldId.DENKU_RM
 
                     ' Only editable cells get this editor; otherwise m_curEditor stays Nothing.
                     If objState Then
@@ -247,7 +247,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoSYUKKA_KBN
+                Case fldId.SYUKKA_RM
 
                     If objState Then
 
@@ -255,12 +255,12 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoMST_CD
+                Case fldId.HIN_CD
 
                     ' Unlike most cases, this editor is chosen even when the cell is not editable;
                     ' it then opens read-only with the reference button hidden. If the field is
                     ' not valid or not displayed, no editor opens.
-                    If m_SpdInfo.Fld(gColNoMST_CD).IsYuko AndAlso m_SpdInfo.Fld(gColNoMST_CD).IsDisp Then
+                    If m_SpdInfo.Fld(fldId.HIN_CD).IsYuko AndAlso m_SpdInfo.Fld(fldId.HIN_CD).IsDisp Then
 
                         With txtEditorStr_Cd
 
@@ -291,7 +291,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gColNoMST_NM
+                Case fldId.HIN_NM1
 
                     If objState Then
 
@@ -328,7 +328,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoMST_JyuryoBikou
+                Case fldId.KIKAKU
 
                     If objState Then
 
@@ -354,11 +354,11 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoSYOHIN_CD
+                Case fldId.SOUKO_CD
 
-                    Dim tLotFl As genmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(gColNoLOT_FL).Dan, m_SpdInfo.Fld(gColNoLOT_FL).Retu)
+                    Dim tLotFl As genmLotFl = SpdComm.GetCellValue_Integer(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu)
 
-                    If m_SpdInfo.Fld(gColNoSYOHIN_CD).IsYuko AndAlso m_SpdInfo.Fld(gColNoSYOHIN_CD).IsDisp Then
+                    If m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko AndAlso m_SpdInfo.Fld(fldId.SOUKO_CD).IsDisp Then
 
                         With txtEditorStr_Cd
 
@@ -397,12 +397,12 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoMST_SeiCd
+                Case fldId.LOT_NO
                     ' This editor opens only when the LOT_FL cell of the record holds 1.
-                    If SpdComm.GetCellValue_Integer(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(gColNoLOT_FL).Dan, m_SpdInfo.Fld(gColNoLOT_FL).Retu) = 1 Then
+                    If SpdComm.GetCellValue_Integer(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu) = 1 Then
                         ' Exit Select leaves m_curEditor Nothing, so ShowEditor stops without
                         ' showing an editor.
-                        If Not m_SpdInfo.Fld(gColNoMST_SeiCd).IsYuko OrElse Not m_SpdInfo.Fld(gColNoMST_SeiCd).IsDisp Then Exit Select
+                        If Not m_SpdInfo.Fld(fldId.LOT_NO).IsYuko OrElse Not m_SpdInfo.Fld(fldId.LOT_NO).IsDisp Then Exit Select
 
                         If objState Then
 
@@ -440,7 +440,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gColNoSUR
+                Case fldId.IRI_SUR
 
                     If objState Then
 
@@ -465,7 +465,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gColNoSIIRE_SUR
+                Case fldId.CASE_SUR
 
 
                     If objState Then
@@ -489,7 +489,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoDST_KUBUN_AL
+                Case fldId.G_TANKA_FL
 
                     If objState Then
 
@@ -510,7 +510,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoSIIRE_KUBUN_AL
+                Case fldId.TANKA_FL
 
                     If objState Then
 
@@ -531,7 +531,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoOrderSur   '発注数
+                Case fldId.JUR   '発注数
 
                     If objState Then
                         'デフォルトエディタ
@@ -554,7 +554,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gColNoSur_Sum
+                Case fldId.SUR
 
                     If objState Then
                         'デフォルトエディタ
@@ -575,7 +575,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gColNoTANI_CD
+                Case fldId.TANI_NM
 
                     If objState Then
 
@@ -586,7 +586,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoTANKA
+                Case fldId.GENTANKA
 
                     If objState Then
 
@@ -610,7 +610,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gColNoKIN_GAKU
+                Case fldId.GEN_ZEIOFF
 
                     If objState Then
 
@@ -633,7 +633,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoURI_TANKA
+                Case fldId.TANKA
 
                     If objState Then
 
@@ -655,7 +655,7 @@ Partial Public Class FRM_D06_001
                     End If
 
 
-                Case gColNoURI_KIN
+                Case fldId.KIN
 
                     If objState Then
 
@@ -720,7 +720,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoTOKI_MST_CD
+                Case fldId.SIRSK_CD
 
                     If objState Then
 
@@ -744,7 +744,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoBIKOU_SEQ
+                Case fldId.BIKOU
 
                     If objState Then
                         'デフォルトエディタ
@@ -756,7 +756,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoBIKOU_NM
+                Case fldId.BIKOU2
 
                     If objState Then
 
@@ -777,7 +777,7 @@ Partial Public Class FRM_D06_001
 
                     End If
 
-                Case gColNoKAZEI_KBN
+                Case fldId.KAZEI_RM
 
                     If objState Then
 
@@ -874,7 +874,7 @@ Partial Public Class FRM_D06_001
 
             ' The DENKU_CD cell of this record is read whichever row of the record is selected.
             ' Its index drives both the sign rules and the combo selection below.
-            DB_Denku_Cd = SpdComm.GetCellValue_String(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(gColNoDENKU_CD).Dan, m_SpdInfo.Fld(gColNoDENKU_CD).Retu)
+            DB_Denku_Cd = SpdComm.GetCellValue_String(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
 
             M_Denku_Idx = FK07.FK07_GetDenkuIdx(m_Denku, DB_Denku_Cd)
 
@@ -991,39 +991,39 @@ Partial Public Class FRM_D06_001
                 Case GetType(Ctl_GcColorCombo).Name
 
                     Select Case iItemID
-                        Case gColNoDENKU_CD
+                        Case fldId.DENKU_RM
                             Dim iSelidx As Int32 = M_Denku_Idx
                             DirectCast(m_curEditor, Ctl_GcColorCombo).SelectedIndex = iSelidx
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Modified = False
 
-                        Case gColNoSYUKKA_KBN
+                        Case fldId.SYUKKA_RM
                             Dim iSelidx As Int32
 
-                            iSelidx = SpdComm.GetCellValue_Integer(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(gColNoSYUKKA_KBN).Dan, m_SpdInfo.Fld(gColNoSYUKKA_KBN).Retu)
+                            iSelidx = SpdComm.GetCellValue_Integer(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(fldId.SYUKKA_FL).Dan, m_SpdInfo.Fld(fldId.SYUKKA_FL).Retu)
                             ' The cell holds a 1-based value and the combo a 0-based index, so
                             ' cell 1 selects item 0 and cell 0 gives -1.
                             iSelidx = iSelidx - 1
                             DirectCast(m_curEditor, Ctl_GcColorCombo).SelectedIndex = iSelidx
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Modified = False
 
-                        Case gColNoTANI_CD
+                        Case fldId.TANI_NM
                             '個別に設定しないと上手く行かないのはなぜ
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Modified = False
 
-                        Case gColNoKAZEI_KBN
+                        Case fldId.KAZEI_RM
                             Dim iSelidx As Int32
                             Dim DB_Kazei_Kbn As String
 
                             iSelidx = -1
 
-                            DB_Kazei_Kbn = SpdComm.GetCellValue_String(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(gColNoKAZEI_KBN).Dan, m_SpdInfo.Fld(gColNoKAZEI_KBN).Retu)
+                            DB_Kazei_Kbn = SpdComm.GetCellValue_String(spd1_Main, iSaikeisanSel_Cnt + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu)
                             iSelidx = FK07.FK07_GetKazeiIdx(m_KazeiUri, DB_Kazei_Kbn)
 
                             DirectCast(m_curEditor, Ctl_GcColorCombo).SelectedIndex = iSelidx
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Modified = False
 
-                        Case gColNoBIKOU_SEQ
+                        Case fldId.BIKOU
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Text = SpdComm.GetCellValue_String(spd1_Main, m_curRow, m_curCol)
                             DirectCast(m_curEditor, Ctl_GcColorCombo).Modified = False
 

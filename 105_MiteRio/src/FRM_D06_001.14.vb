@@ -457,64 +457,64 @@ Partial Public Class FRM_D06_001
                 SpdComm2.GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intColType, intColIdx)
 
                 Select Case intColType
-                    Case enmCol_Del         '行削除
+                    Case fldId.DelChk         '行削除
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
-                    Case enmCol_DetSyu      '伝区
+                    Case fldId.DENKU_RM      '伝区
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    Case enmCol_SyuDenSyu   '出荷区分
+                    Case fldId.SYUKKA_RM   '出荷区分
                         lblSetumei.Text = "【出荷区分】受注数に対する売上数の割合を、未納/一部/完納 として表示されます"
-                    Case enmCol_SKUCD       '商品コード
+                    Case fldId.HIN_CD       '商品コード
                         lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
-                    Case enmCol_SHNNM1      '品名
+                    Case fldId.HIN_NM1      '品名
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
-                    Case enmCol_KikakuNm    '規格
+                    Case fldId.KIKAKU    '規格
                         lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE &
                                             "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
-                    Case enmCol_UriSouko,
-                         enmCol_NouSouko    '倉庫
+                    Case fldId.SOUKO_CD,
+                         fldId.SOUKO_RM    '倉庫
                         ' Warehouse help is shown only when warehouse use is Ari. Otherwise the
                         ' label stays empty.
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます。 " &
                                                 "F4=倉庫別在庫一覧、space=倉庫参照"
                         End If
-                    Case enmCol_LotNo       'LOTNo
+                    Case fldId.LOT_NO       'LOTNo
                         lblSetumei.Text = "【LOTNo】ロット管理商品の場合に入力します。" &
                                           "F4(space)=ﾛｯﾄ別在庫一覧、F3=ﾛｯﾄ別在庫一覧（在庫数量0以下の過去履歴用）"
-                    Case enmCol_LotRenNo    'LOT連番
+                    Case fldId.LOT_RENBAN    'LOT連番
                         lblSetumei.Text = "【LOT連番】LOTNo入力時に自動表示されます"
-                    Case enmCol_Nouki       '明細納期
+                    Case fldId.NOUKI_YMD       '明細納期
                         lblSetumei.Text = "【明細納期】ヘッダの納期が自動設定されますので、明細ごとに納期が異なる場合のみ訂正入力して下さい"
-                    Case enmCol_SyoYukoMukoDate     '賞味期限
+                    Case fldId.SELL_BY_YMD     '賞味期限
                         lblSetumei.Text = "【賞味期限】LOTNo入力時に自動表示されます"
-                    Case enmCol_IrisuSu     '入数
+                    Case fldId.IRI_SUR     '入数
                         ' Help for the units-per-case column is shown only when that setting is
                         ' Ari.
                         If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【入数】商品コード入力時にマスタの標準入数が自動設定されます"
                         End If
-                    Case enmCol_caseSu      'ケース数
+                    Case fldId.CASE_SUR      'ケース数
                         lblSetumei.Text = "【ケース数】商品コード入力時に1が自動設定されます。" &
                                             "単価区分が「Ｃ」の場合は金額がケース数に応じて計算されます"
-                    Case enmCol_GentankaKbn      '原単価区分
+                    Case fldId.G_TANKA_FL      '原単価区分
                         lblSetumei.Text = "【原単価区分】P=数量×単価、K=重量×単価のいずれかを指定できます。" &
                                             "この指定に応じて受注金額が自動計算されます"
-                    Case enmCol_tankaKbn     '単価区分
+                    Case fldId.TANKA_FL     '単価区分
                         lblSetumei.Text = "【単価区分】P=数量×単価、C=ケース×単価、K=重量×単価のいずれかを指定できます。" &
                                             "この指定に応じて受注金額が自動計算されます"
-                    Case enmCol_Jyutyu_J    '受注重量
+                    Case fldId.JUR    '受注重量
                         lblSetumei.Text = "【受注重量】単価区分または原単価区分が「Ｋ」の場合は金額および原価が重量に応じて計算されます"
-                    Case enmCol_Jyutyu_J_Tani   '重量単位
+                    Case fldId.JUR_TANI_NM   '重量単位
                         lblSetumei.Text = "【重量単位】商品コード入力時にマスタの重量単位が自動表示されます"
-                    Case enmCol_Jyutyu_Su   '受注数量
+                    Case fldId.SUR   '受注数量
                         lblSetumei.Text = "【受注数量】単価区分または原単価区分が「Ｐ」の場合は金額および原価が数量に応じて計算されます"
-                    Case enmCol_Jyutyu_Su_Tani  '単位
+                    Case fldId.TANI_NM  '単位
                         lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
-                    Case enmCol_mtanka      '受注原単価
+                    Case fldId.GENTANKA      '受注原単価
                         lblSetumei.Text = "【受注原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
-                    Case enmCol_Genka       '受注原価
+                    Case fldId.GEN_ZEIOFF       '受注原価
                         lblSetumei.Text = "【受注原価】自動的に計算されますので基本的には入力不要です"
-                    Case enmCol_Tanka       '受注単価
+                    Case fldId.TANKA       '受注単価
                         lblSetumei.Text = "【受注単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。" &
                                             "F3=売上単価履歴、F4(space)=売上単価計算"
                         ' The foreign-currency suffix depends on m_Toksk.GAIKOKU_FL. m_Toksk is
@@ -522,46 +522,46 @@ Partial Public Class FRM_D06_001
                         If m_Toksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto Then
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は使用できません"
                         End If
-                    Case enmCol_Kingaku     '受注金額
+                    Case fldId.KIN     '受注金額
                         lblSetumei.Text = "【受注金額】自動的に計算されますので基本的には入力不要です"
                         ' For Soto customers the amount column carries an extra line, appended
                         ' after the base text.
                         If m_Toksk.GAIKOKU_FL = FKDef.genmGaikokuFl.Soto Then
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は入力できません。「外貨金額×レート」が表示されます"
                         End If
-                    Case enmCol_GaikaTanka  '外貨単価
+                    Case fldId.GAI_TANKA  '外貨単価
                         lblSetumei.Text = "【外貨単価】外貨の場合に登録済みの通貨別単価が自動設定されます。" &
                                             "得意先別単価が登録されている場合は得意先別単価が優先されます。" &
                                             "通貨がJPYの場合は入力できません。" &
                                             "F3=売上単価履歴、F4(space)=売上単価計算"
-                    Case enmCol_GaikaKin    '外貨金額
+                    Case fldId.GAI_KIN    '外貨金額
                         lblSetumei.Text = "【外貨金額】外貨単価をもとに自動的に計算されます。通貨がJPYの場合は入力できません"
 
-                    Case enmCol_Bikou1      '備考１
+                    Case fldId.BIKOU      '備考１
                         lblSetumei.Text = "【備考１】この明細に関するコメント等を入力します。"
-                    Case enmCol_Bikou2      '備考２
+                    Case fldId.BIKOU2      '備考２
                         lblSetumei.Text = "【備考２】この明細に関するコメント等を入力します。"
-                    Case enmCol_SireCd      '仕入先
+                    Case fldId.SIRSK_CD      '仕入先
                         lblSetumei.Text = "【仕入先】この明細の商品の仕入先を入力します。" &
                                           "仕入先を入力することで同時発注処理の対象になります"
-                    Case enmCol_CheckMarkMei    'チェックマーク
+                    Case fldId.CHECK_MK    'チェックマーク
                         lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
-                    Case enmCol_Kazei_Jyu   '課税区分
+                    Case fldId.KAZEI_RM   '課税区分
                         lblSetumei.Text = "【課税区分】商品コード入力時にマスタの受注用課税区分が自動設定されます"
                 End Select
 
                 ' This must run after the text is built. It blanks the help for columns whose
                 ' display setting is off, whatever the first Select chose.
                 Select Case intColType
-                    Case enmCol_Nouki                       '納期、表示設定
+                    Case fldId.NOUKI_YMD                       '納期、表示設定
                         ' If() evaluates only the chosen branch. When the setting is False, the
                         ' label ends up empty.
                         lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(9), lblSetumei.Text, "")
-                    Case enmCol_SyoYukoMukoDate             '賞味期限、表示設定
+                    Case fldId.SELL_BY_YMD             '賞味期限、表示設定
                         lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(10), lblSetumei.Text, "")
-                    Case enmCol_mtanka, enmCol_Genka        '原単価、原価、表示設定
+                    Case fldId.GENTANKA, fldId.GEN_ZEIOFF        '原単価、原価、表示設定
                         lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(11), lblSetumei.Text, "")
-                    Case enmCol_Jyutyu_J, enmCol_Jyutyu_J_Tani             '受注重量、重量単位、表示設定
+                    Case fldId.JUR, fldId.JUR_TANI_NM             '受注重量、重量単位、表示設定
                         lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(14), lblSetumei.Text, "")
                 End Select
         End Select
@@ -597,7 +597,7 @@ Partial Public Class FRM_D06_001
 
             ' With manual numbering, the order number starts blank and focus goes to txtJyuNo for
             ' input. Otherwise the assigned DEN_NO is shown and focus skips ahead to txtMitNo.
-            If m_Saiban.SAIBANHOU = FKCom.FKDef.genmSaibanHou.Nyuryoku Then
+            If m_Saiban.SAIBANHOU = FKDef.genmSaibanHou.Nyuryoku Then
                 strDenNo = ""
                 objFocusCtrl = txtJyuNo
 

@@ -151,14 +151,14 @@ Partial Public Class FRM_D06_001
 
             With m_SpdInfo
                 For RowIdx = 0 To (RowMax - m_SpdInfo.DanSuu + 1) Step m_SpdInfo.DanSuu
-                    FlgMeisaiKind = GetCellValue_Boolean(spd1_Main, RowIdx + .Fld(FormSpdNO_All).Dan, .Fld(FormSpdNO_All).Retu)
-                    NonyusakiCD = GetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_NounyuusakiCD).Dan, .Fld(FormSpdNO_NounyuusakiCD).Retu)      '20160714 要望一覧№26追加
-                    DenZouKbn = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(FormSpdNO_HacchuuNouKbn).Dan, .Fld(FormSpdNO_HacchuuNouKbn).Retu)      'No.142 追加
+                    FlgMeisaiKind = GetCellValue_Boolean(spd1_Main, RowIdx + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    NonyusakiCD = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)      '20160714 要望一覧№26追加
+                    DenZouKbn = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)      'No.142 追加
 
-                    Denku = GetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_DenkuKbn).Dan, .Fld(FormSpdNO_DenkuKbn).Retu)
-                    RetuMei = GetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_RetuMei).Dan, .Fld(FormSpdNO_RetuMei).Retu)      '20160714 要望一覧№26追加
+                    Denku = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                    RetuMei = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)      '20160714 要望一覧№26追加
                     Nouki = ""
-                    Nouki = GetCellValue_Date(spd1_Main, RowIdx + .Fld(FormSpdNO_NouAlsoSyoriDay).Dan, .Fld(FormSpdNO_NouAlsoSyoriDay).Retu)
+                    Nouki = GetCellValue_Date(spd1_Main, RowIdx + .Fld(fldId.NOUKI_YMD).Dan, .Fld(fldId.NOUKI_YMD).Retu)
                     ' A passed delivery date overrides every row's own date for the tax lookup.
                     ' Without one, a row with no date falls back to the screen's tax base date.
                     If IsNothing(PI_NoukiYmd) = False Then Nouki = Trim(PI_NoukiYmd)
@@ -179,13 +179,13 @@ Partial Public Class FRM_D06_001
                         Denku <> "" Then
 
                         If (NonyusakiCD = "410" OrElse NonyusakiCD = "420" OrElse NonyusakiCD = "430" OrElse NonyusakiCD = "413" OrElse NonyusakiCD = "423" OrElse NonyusakiCD = "433") Then
-                            SetCellValue_Date(spd1_Main, RowIdx + .Fld(FormSpdNO_NouAlsoSyoriDay).Dan, .Fld(FormSpdNO_NouAlsoSyoriDay).Retu, PI_NoukiYmd, False)
+                            SetCellValue_Date(spd1_Main, RowIdx + .Fld(fldId.NOUKI_YMD).Dan, .Fld(fldId.NOUKI_YMD).Retu, PI_NoukiYmd, False)
                         End If
                     End If
 
                     ' Cost and amounts are recalculated only when the setter reports through
                     ' FlgNewVal_Over1.
-                    SetCellValue_Integer(spd1_Main, RowIdx + .Fld(FormSpdNO_ZeiRitu).Dan, .Fld(FormSpdNO_ZeiRitu).Retu, ZEI_CD, FlgNewVal_Over1)
+                    SetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, ZEI_CD, FlgNewVal_Over1)
                     If FlgNewVal_Over1 Then
                         SpdInput_On_Genka(RowIdx, False)
                         SpdInput_On_Kin(RowIdx, False)
@@ -233,19 +233,19 @@ Partial Public Class FRM_D06_001
 
             With m_SpdInfo
                 For RowIdx = 0 To (RowMax - m_SpdInfo.DanSuu + 1) Step m_SpdInfo.DanSuu
-                    FlgMeisaiKind = GetCellValue_Boolean(spd1_Main, RowIdx + .Fld(FormSpdNO_All).Dan, .Fld(FormSpdNO_All).Retu)
-                    Dim SpdVal_DenZouKbn As Integer = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(FormSpdNO_HacchuuNouKbn).Dan, .Fld(FormSpdNO_HacchuuNouKbn).Retu)      'No.142 追加
-                    NonyusakiCD = GetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_NounyuusakiCD).Dan, .Fld(FormSpdNO_NounyuusakiCD).Retu)
+                    FlgMeisaiKind = GetCellValue_Boolean(spd1_Main, RowIdx + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                    Dim SpdVal_DenZouKbn As Integer = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)      'No.142 追加
+                    NonyusakiCD = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, NonyusakiCD)
-                    Denku = GetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_DenkuKbn).Dan, .Fld(FormSpdNO_DenkuKbn).Retu)
+                    Denku = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        Dim SoukoCD As String = GetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_SoukoCD).Dan, .Fld(FormSpdNO_SoukoCD).Retu)
+                        Dim SoukoCD As String = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
                     End If
 
-                    Dim SpdVal_RyouLotNo As Decimal = GetCellValue_Decimal(spd1_Main, RowIdx + .Fld(FormSpdNO_ryou_lotNO).Dan, .Fld(FormSpdNO_ryou_lotNO).Retu)
-                    SpdVal_Gentanka_Sir = GetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_Gentanka_Sir).Dan, .Fld(FormSpdNO_Gentanka_Sir).Retu)
-                    SpdVal_GenTnkKeisanHou = CType(GetCellValue_Integer(spd1_Main, RowIdx + .Fld(FormSpdNO_GentankaKeisanHou).Dan, .Fld(FormSpdNO_GentankaKeisanHou).Retu), FKDef.genmGenkaHou)
-                    Dim SoukoZaikoTanka As Decimal = GetCellValue_Decimal(spd1_Main, RowIdx + .Fld(FormSpdNO_SoukoZaikoTanka).Dan, .Fld(FormSpdNO_SoukoZaikoTanka).Retu)
+                    Dim SpdVal_RyouLotNo As Decimal = GetCellValue_Decimal(spd1_Main, RowIdx + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu)
+                    SpdVal_Gentanka_Sir = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu)
+                    SpdVal_GenTnkKeisanHou = CType(GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu), FKDef.genmGenkaHou)
+                    Dim SoukoZaikoTanka As Decimal = GetCellValue_Decimal(spd1_Main, RowIdx + .Fld(fldId.GenTnk_ZaikoTnk).Dan, .Fld(fldId.GenTnk_ZaikoTnk).Retu)
 
                     '滞留入力以外
                     If SpdVal_DenZouKbn = 0 AndAlso
@@ -254,11 +254,11 @@ Partial Public Class FRM_D06_001
 
                         ' Only these calculation methods reload the stock unit price from the row.
                         If SpdVal_GenTnkKeisanHou = FKDef.genmGenkaHou.LastSir OrElse
-                            SpdVal_GenTnkKeisanHou = FKDef.genmGenkaHou.TRI_NAIGAI OrElse
-                            SpdVal_GenTnkKeisanHou = FKDef.genmGenkaHou.SOUKO_NAIGAI OrElse
+                            SpdVal_GenTnkKeisanHou = FKDef.genmGenkaHou.MonthAvg OrElse
+                            SpdVal_GenTnkKeisanHou = FKDef.genmGenkaHou.SoukoMovingAvg OrElse
                             SpdVal_GenTnkKeisanHou = FKDef.genmGenkaHou.Lot Then
 
-                            SpdVal_LastZaikoTanka = GetCellValue_Decimal(spd1_Main, RowIdx + .Fld(FormSpdNO_ZaikoTanka).Dan, .Fld(FormSpdNO_ZaikoTanka).Retu)
+                            SpdVal_LastZaikoTanka = GetCellValue_Decimal(spd1_Main, RowIdx + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
                         End If
 
                         '仕入れ系
@@ -266,12 +266,12 @@ Partial Public Class FRM_D06_001
                             ' Only the 410, 420 and 430 purchase codes are handled here, a
                             ' narrower set than in the tax pass. The cost-source value read from
                             ' this row is written back unchanged.
-                            SetCellValue_String(spd1_Main, RowIdx + .Fld(FormSpdNO_Gentanka_Sir).Dan, .Fld(FormSpdNO_Gentanka_Sir).Retu, SpdVal_Gentanka_Sir, False)
+                            SetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu, SpdVal_Gentanka_Sir, False)
                             ' The magnitude is kept and the sign comes from the slip category's
                             ' TANKA_FUGO. For example, a price of -120 with a sign of 1 becomes
                             ' 120.
                             SpdVal_LastZaikoTanka = Math.Abs(SpdVal_LastZaikoTanka) * CInt(m_Denku(DenkuIdx).TANKA_FUGO)
-                            SetCellValue_Decimal(spd1_Main, RowIdx + .Fld(FormSpdNO_ZaikoTanka).Dan, .Fld(FormSpdNO_ZaikoTanka).Retu, SpdVal_LastZaikoTanka, FlgNewVal_Over1)
+                            SetCellValue_Decimal(spd1_Main, RowIdx + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu, SpdVal_LastZaikoTanka, FlgNewVal_Over1)
                             If FlgNewVal_Over1 Then
                                 ' The cost unit price is recalculated only when the stock price
                                 ' cell actually changed.

@@ -353,14 +353,14 @@ Partial Public Class FRM_D06_001
                             ' Cost unit price is set only for the sales types 410, 420 and 430;
                             ' every other line costs 0. When gunyJYU_USE_MITGENKA is Ari, the
                             ' quote's GENTANKA is used for every costing method. Otherwise
-                            ' LastSir, ShisaanSiire and ShisaanMokuhyo use the stock price, and
+                            ' LastSir, SoukoMovingAvg and MonthAvg use the stock price, and
                             ' all other methods use the standard cost.
                             If TEMP_Jyubd.DENKU_CD = "410" OrElse TEMP_Jyubd.DENKU_CD = "420" OrElse TEMP_Jyubd.DENKU_CD = "430" Then
 
                                 Select Case TEMP_Jyubd.Hin_GENKA_HOU
 
                                     Case FKDef.genmGenkaHou.LastSir,
-                                         FKDef.genmGenkaHou.ShisaanSiire, FKDef.genmGenkaHou.ShisaanMokuhyo
+                                         FKDef.genmGenkaHou.SoukoMovingAvg, FKDef.genmGenkaHou.MonthAvg
 
                                         If FK01.gunyJYU_USE_MITGENKA = FKDef.genmKyokaKbn.Ari Then
                                             TEMP_Jyubd.GENTANKA = PI_MitData.Bd(intBdIdx).GENTANKA

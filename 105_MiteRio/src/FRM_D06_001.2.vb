@@ -174,7 +174,7 @@ Partial Public Class FRM_D06_001
             If nRet < 0 Then Exit Sub
 
             '*** 課税コンボデータの取得 ***
-            nRet = FK07_SetKazeiLst(FKDef.genmZeibun.uriage, m_KazeiUri, Me.cboEditor_Kazei, sErrMsg, False)
+            nRet = FK07_SetKazeiLst(FKDef.genmZeibun.Uri, m_KazeiUri, Me.cboEditor_Kazei, sErrMsg, False)
             If nRet < 0 Then Exit Sub
 
             '*** 前処理 ***

@@ -2,6 +2,7 @@ Partial Public Class FRM_D06_001
     Inherits FRM_COM01_001
 
 #Region "定数：処理名称"
+    Private Const C_DLG_CANCEL As Integer = 100           '参照画面の戻り値：選択無し（キャンセル）
 
 #End Region
 
@@ -140,7 +141,7 @@ Partial Public Class FRM_D06_001
 
                 WW_Ret = FK13.ShowSansyo(Me, WW_NewData, PO_SelSouko)
                 Select Case WW_Ret
-                    Case C_DLG_OK
+                    Case FK02.C_OK
                         '選択
 
                     Case C_DLG_CANCEL
@@ -157,7 +158,7 @@ Partial Public Class FRM_D06_001
 
             End With
 
-            RtnCode = C_DLG_OK
+            RtnCode = FK02.C_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -194,7 +195,7 @@ Partial Public Class FRM_D06_001
 
         ' Builds the available quantity per lot. It starts from the lot stock, adds back this
         ' order's saved lines in update modes, subtracts unchecked grid rows and subtracts other
-        ' orders' reservations. Returns C_DLG_OK, or -255 with PO_ErrMsg set. It shows no message
+        ' orders' reservations. Returns FK02.C_OK, or -255 with PO_ErrMsg set. It shows no message
         ' itself.
         Dim RtnCode As Integer = -255
         Dim WW_LotZaiko As FK13Lot.gtypFK13LotMeisai = New FK13Lot.gtypFK13LotMeisai
@@ -220,7 +221,7 @@ Partial Public Class FRM_D06_001
             ' grid rows are subtracted. Only lines for this warehouse and item with a non-zero lot
             ' serial count. A lot missing from the stock list is ignored.
             Select Case m_Mode
-                Case MyMode.UpdateMode, MyMode.UpdateRecordMode
+                Case MyMode.Edit_2, MyMode.Delete_2
 
                     For X As Integer = 0 To m_JyuOld.Bd.Count - 1
                         If m_JyuOld.Bd(X).SOUKO_CD = PI_SoukoCd AndAlso
@@ -244,10 +245,10 @@ Partial Public Class FRM_D06_001
 
             End Select
 
-            ' UpdateRecordMode gets the add-back above but no grid subtraction.
+            ' Delete_2 gets the add-back above but no grid subtraction.
             Select Case m_Mode
 
-                Case MyMode.InsertMode, MyMode.UpdateMode
+                Case MyMode.Add_2, MyMode.Edit_2
                     ' One record spans DanSuu grid rows. When row adding is allowed, the last
                     ' block is the blank entry record and is left out.
                     Dim LastRow As Integer = spd1_Main.RowCount - 1
@@ -379,7 +380,7 @@ Partial Public Class FRM_D06_001
                 End If
             Next
 
-            RtnCode = C_DLG_OK
+            RtnCode = FK02.C_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -411,7 +412,7 @@ Partial Public Class FRM_D06_001
                            ByRef PO_SelLot As FK13Lot.gtypFK13SelLot,
                            ByVal PI_KeyDownF3 As Boolean) As Integer
 
-        ' Shows the lot stock box for the row at PI_FirstRow. Returns C_DLG_OK with PO_SelLot set,
+        ' Shows the lot stock box for the row at PI_FirstRow. Returns FK02.C_OK with PO_SelLot set,
         ' C_DLG_CANCEL on cancel, and -255 with an empty selection otherwise.
         Dim RtnCode As Integer = -255
         Dim WW_Ret As Integer
@@ -557,7 +558,7 @@ Partial Public Class FRM_D06_001
                     End If
                 End If
                 Select Case WW_Ret
-                    Case C_DLG_OK
+                    Case FK02.C_OK
                         '選択
 
                     Case C_DLG_CANCEL
@@ -573,7 +574,7 @@ Partial Public Class FRM_D06_001
 
             End With
 
-            RtnCode = C_DLG_OK
+            RtnCode = FK02.C_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -596,7 +597,7 @@ Partial Public Class FRM_D06_001
     Private Function ShowSansyoForJyuNo(ByVal PI_DataLst As List(Of CLS_D06_Jyu.gtypJyuHd),
                                         ByRef PO_SelIdx As Integer) As Integer
 
-        ' Lists the given orders for selection. Returns C_DLG_OK only when one is chosen, and -255
+        ' Lists the given orders for selection. Returns FK02.C_OK only when one is chosen, and -255
         ' on cancel as well as on error.
         Dim RtnCode As Integer = -255
         Dim WW_ErrMsg As String = ""
@@ -705,9 +706,9 @@ Partial Public Class FRM_D06_001
             End With
 
             Select Case FK05.ShowSansyo(Me, "受注No", WW_ParamStyles, WW_DataList, PO_SelIdx)
-                Case C_DLG_OK
+                Case FK02.C_OK
                     '選択
-                    RtnCode = C_DLG_OK
+                    RtnCode = FK02.C_OK
                     Exit Try
 
                 Case Else

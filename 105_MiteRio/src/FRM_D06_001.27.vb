@@ -351,10 +351,10 @@ Partial Public Class FRM_D06_001
                     With m_SpdInfo.Fld(10)
                         SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, Trim(txtNoukiYmd.Text))
                     End With
-                    ' LastSir, HZM and HZG take the stock price. Every other costing method takes
+                    ' LastSir, SoukoMovingAvg and MonthAvg take the stock price. Every other costing method takes
                     ' the estimate price.
                     Select Case PI_HinStruct.GENKA_HOU
-                        Case genmGenkaHou.LastSir, genmGenkaHou.HZM, genmGenkaHou.HZG
+                        Case genmGenkaHou.LastSir, genmGenkaHou.SoukoMovingAvg, genmGenkaHou.MonthAvg
                             WidGENKA_TNK = motoZaikoTnk
                         Case genmGenkaHou.Lot
                             WidGENKA_TNK = motoTnk
@@ -371,6 +371,7 @@ Partial Public Class FRM_D06_001
                     ''売上単価の計算
 
                     Dim outTnk As Decimal = 0
+                    Dim outSourceTable As FK08.FK08GetUriTnk_SorceTable = FK08.FK08GetUriTnk_SorceTable.None
                     ' Selling price lookup: "JPY" uses the domestic lookup with the delivery code.
                     ' Any other currency uses the foreign lookup with the currency's price digits.
                     If m_Target.TUKA_CD = "JPY" Then
@@ -384,7 +385,7 @@ Partial Public Class FRM_D06_001
                                   , 0 _
                                   , WidTANKA _
                                   , outTnk _
-                                  , , CType(PI_HinStruct.KAKERITU_YOUHI, genmKakerituYouhi))
+                                  , outSourceTable, CType(PI_HinStruct.KAKERITU_YOUHI, genmKakerituYouhi))
 
                         ' Selling price takes TANKA_FUGO like cost price.
                         outTnk = Math.Abs(outTnk) * m_Denku(DenkuIdx).TANKA_FUGO  '伝票区分マスタに戻す(DENKU_MST.TANKA_FUGO)
@@ -413,7 +414,7 @@ Partial Public Class FRM_D06_001
                                         , 0 _
                                         , WidTANKA _
                                         , outTnk _
-                                        , , CType(PI_HinStruct.KAKERITU_YOUHI, genmKakerituYouhi))
+                                        , outSourceTable, CType(PI_HinStruct.KAKERITU_YOUHI, genmKakerituYouhi))
 
                         outTnk = Math.Abs(outTnk) * m_Denku(DenkuIdx).TANKA_FUGO  '伝票区分マスタに戻す(DENKU_MST.TANKA_FUGO)
 

@@ -47,26 +47,26 @@ Partial Public Class FRM_D06_001
         Dim WW_GAI_KIN2_Hin As Decimal
         Try
             WW_Retsuban_Hin = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(38).Dan, m_SpdInfo.Fld(38).Retu)
-            WW_GENKA_HOU_Hin = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_DENKU_CD).Dan, m_SpdInfo.Fld(C_COL_DENKU_CD).Retu)
+            WW_GENKA_HOU_Hin = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
 
-            ' WW_URI_TANKA_Hin holds the C_COL_SUR cell, the line quantity. It is passed to the
+            ' WW_URI_TANKA_Hin holds the fldId.JUR cell, the line weight. It is passed to the
             ' price lookups, recalculated by AutoCalc_Jur and written back to the same cell.
-            WW_URI_TANKA_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_SUR).Dan, m_SpdInfo.Fld(C_COL_SUR).Retu)
-            ' WW_GENKA_KIN_Hin is the C_COL_NISU cell. It goes to the cost and amount calculations
+            WW_URI_TANKA_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
+            ' WW_GENKA_KIN_Hin is the fldId.CASE_SUR cell. It goes to the cost and amount calculations
             ' as read.
-            WW_GENKA_KIN_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_NISU).Dan, m_SpdInfo.Fld(C_COL_NISU).Retu)
-            WW_GENKA_TANKA_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_ZAIKO_TNK_NUKI).Dan, m_SpdInfo.Fld(C_COL_ZAIKO_TNK_NUKI).Retu)
+            WW_GENKA_KIN_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, m_SpdInfo.Fld(fldId.CASE_SUR).Retu)
+            WW_GENKA_TANKA_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             WW_SUR_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(49).Dan, m_SpdInfo.Fld(49).Retu)
             WW_KOTEI_TANKA_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu)
-            WW_TANKA_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_BUK_TNK).Dan, m_SpdInfo.Fld(C_COL_BUK_TNK).Retu)
-            WW_GAI_KIN_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_1).Dan, m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_1).Retu)
+            WW_TANKA_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
+            WW_GAI_KIN_Hin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu)
 
-            WW_GENKA_KBN_HIN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GEN_KBN).Dan, m_SpdInfo.Fld(C_COL_GEN_KBN).Retu)
-            WW_TNK_KBN_HIN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_TNK_KBN).Dan, m_SpdInfo.Fld(C_COL_TNK_KBN).Retu)
+            WW_GENKA_KBN_HIN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu)
+            WW_TNK_KBN_HIN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA_FL).Dan, m_SpdInfo.Fld(fldId.TANKA_FL).Retu)
 
-            WW_LOT_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_LOT_FL).Dan, m_SpdInfo.Fld(C_COL_LOT_FL).Retu), _
+            WW_LOT_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu), _
                                    FKDef.genmLotFl)
-            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GENKA_HOU).Dan, m_SpdInfo.Fld(C_COL_GENKA_HOU).Retu), _
+            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Dan, m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Retu), _
                                    FKDef.genmGenkaHou)
             '--------------------------
             '-- 得意先個別単価対応
@@ -75,7 +75,7 @@ Partial Public Class FRM_D06_001
 
             Dim WW_SOURCE_TABLE As FK08.FK08GetUriTnk_SorceTable
             ' The customer-specific price is looked up only when gunyTOKHIN_TANKA_KBN is 2 or
-            ' more, the Fld(38) code is 410, 420 or 430, and the C_COL_DENKU_CD cell is not empty.
+            ' more, the Fld(38) code is 410, 420 or 430, and the fldId.HIN_CD cell is not empty.
             ' Otherwise the prices already in the grid are kept.
             If gunyTOKHIN_TANKA_KBN >= 2 Then
                 '2014/10/28 得意先個別売上単価対応　準備　追加開始 ↓↓↓
@@ -97,16 +97,16 @@ Partial Public Class FRM_D06_001
 
                                 ' Only a price from the SurTnk table is applied. A price from any
                                 ' other source leaves the grid prices as they are. The same value
-                                ' then goes to both the unit price cell and the GAI_KIN_SPD_1
+                                ' then goes to both the unit price cell and the GAI_TANKA
                                 ' cell.
                                 If WW_SOURCE_TABLE = FK08.FK08GetUriTnk_SorceTable.SurTnk Then
                                     If WW_Uri_Tnk <> WW_TANKA_Hin Then
 
                                         WW_TANKA_Hin = WW_Uri_Tnk
-                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_BUK_TNK).Dan, m_SpdInfo.Fld(C_COL_BUK_TNK).Retu, WW_TANKA_Hin)
+                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, WW_TANKA_Hin)
                                         WW_GAI_KIN_Hin = WW_TANKA_Hin
 
-                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_1).Dan, m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_1).Retu, WW_GAI_KIN_Hin)
+                                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WW_GAI_KIN_Hin)
 
                                     End If
                                 End If
@@ -119,7 +119,7 @@ Partial Public Class FRM_D06_001
                             If WW_Uri_Tnk <> WW_GAI_KIN_Hin Then
                                 WW_GAI_KIN_Hin = WW_Uri_Tnk
 
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_1).Dan, m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_1).Retu, WW_GAI_KIN_Hin)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WW_GAI_KIN_Hin)
                                 ' A zero rate sets the yen unit price to 0 instead of multiplying.
                                 If txtRate.Value = 0 Then
                                     WW_TANKA_Hin = 0
@@ -131,7 +131,7 @@ Partial Public Class FRM_D06_001
                                     WW_TANKA_Hin = COM07_RoundDecimal(WW_GAI_KIN_Hin * txtRate.Value, gKetaTANKA_SYOSU_DISP, m_Toksk.KNG_HSU_FL)
                                 End If
 
-                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_BUK_TNK).Dan, m_SpdInfo.Fld(C_COL_BUK_TNK).Retu, WW_TANKA_Hin)
+                                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, WW_TANKA_Hin)
 
                             End If
                         End If
@@ -145,13 +145,13 @@ Partial Public Class FRM_D06_001
             AutoCalc_Jur(WW_SUR_Hin, WW_GENKA_TANKA_Hin, WW_URI_TANKA_Hin)
             ' The recalculated value feeds AutoCalc_Genka and the amount calculation below, so
             ' this step must stay ahead of them.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_SUR).Dan, m_SpdInfo.Fld(C_COL_SUR).Retu, WW_URI_TANKA_Hin)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, WW_URI_TANKA_Hin)
 
             '原価単価を算出し設定
             AutoCalc_Genka(WW_URI_TANKA_Hin, WW_GENKA_KBN_HIN, WW_GENKA_KIN_Hin, _
                            WW_LOT_FL, WW_GENKA_TANKA_Hin, WW_KOTEI_TANKA_Hin, WW_Genka_Hou, m_Toksk.KNG_HSU_FL, WW_GEN_TNK_Hin)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GEN_TNK).Dan, m_SpdInfo.Fld(C_COL_GEN_TNK).Retu, WW_GEN_TNK_Hin)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GEN_ZEIOFF).Dan, m_SpdInfo.Fld(fldId.GEN_ZEIOFF).Retu, WW_GEN_TNK_Hin)
 
             ' False keeps the follow-up handlers from refreshing totals. Totals are refreshed once
             ' at the end when PI_RefreshTotal is True.
@@ -165,7 +165,7 @@ Partial Public Class FRM_D06_001
                 '単価/数量より売上金額を求める
                 AutoCalc_Kin(WW_URI_TANKA_Hin, WW_TNK_KBN_HIN, WW_GENKA_KIN_Hin, WW_GENKA_TANKA_Hin, WW_TANKA_Hin, m_Toksk.KNG_HSU_FL _
                              , WW_KIN_Hin)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_BUK_KIN).Dan, m_SpdInfo.Fld(C_COL_BUK_KIN).Retu, WW_KIN_Hin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, WW_KIN_Hin)
 
                 Call SpdInput_On_Kin(PI_FirstRow, False)
 
@@ -174,8 +174,8 @@ Partial Public Class FRM_D06_001
                 AutoCalc_GaiKin(WW_URI_TANKA_Hin, WW_TNK_KBN_HIN, WW_GENKA_KIN_Hin, WW_GENKA_TANKA_Hin, _
                                 WW_GAI_KIN_Hin, m_Toksk.KNG_HSU_FL _
                                 , m_Target.GAI_KIN_KETA, WW_GAI_KIN2_Hin)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_2).Dan, _
-                                             m_SpdInfo.Fld(C_COL_GAI_KIN_SPD_2).Retu, WW_GAI_KIN2_Hin)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_KIN).Dan, _
+                                             m_SpdInfo.Fld(fldId.GAI_KIN).Retu, WW_GAI_KIN2_Hin)
 
                 Call SpdInput_On_GaiKin(PI_FirstRow, False)
 
@@ -215,19 +215,19 @@ Partial Public Class FRM_D06_001
         Try
 
             '課税区分をDB値にする
-            WW_KAZEI_KBN = Trim(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_KAZEI_KBN).Dan, m_SpdInfo.Fld(C_COL_KAZEI_KBN).Retu))
+            WW_KAZEI_KBN = Trim(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu))
 
             '課税区分インデックス取得
             WW_KAZEI_IDX = FK07.FK07_GetKazeiIdx(m_KazeiUri, WW_KAZEI_KBN)
 
             '課税区分区分（内税）を画面にセットする
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_KAZEI_UTIZEI).Dan, _
-                                         m_SpdInfo.Fld(C_COL_KAZEI_UTIZEI).Retu, m_KazeiUri(WW_KAZEI_IDX).ZEIRIT_KBN)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIRIT_KBN).Dan, _
+                                         m_SpdInfo.Fld(fldId.ZEIRIT_KBN).Retu, m_KazeiUri(WW_KAZEI_IDX).ZEIRIT_KBN)
 
             '指定課税区分の有効日付（税率）を取得する
             WW_ZEI_RITSU = MDL_FK14.FK14_GetZeirit(m_KazeiAll, WW_KAZEI_KBN, m_KjnDate.TaxKjnYmd)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_KAZEI_RITU_Hin).Dan, _
-                                         m_SpdInfo.Fld(C_COL_KAZEI_RITU_Hin).Retu, WW_ZEI_RITSU, WW_FLG)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIRIT).Dan, _
+                                         m_SpdInfo.Fld(fldId.ZEIRIT).Retu, WW_ZEI_RITSU, WW_FLG)
             ' Cost and amount are re-run only when SetCellValue_Decimal returns True in WW_FLG.
             If WW_FLG = True Then
                 Call SpdInput_On_Genka(PI_FirstRow, PI_RefreshTotal)
@@ -251,7 +251,7 @@ Partial Public Class FRM_D06_001
     End Sub
 
     ''' <summary>
-    ''' Recalculates the cost unit price from the grid cells and rewrites C_COL_GEN_TNK. This sub
+    ''' Recalculates the cost unit price from the grid cells and rewrites fldId.GEN_ZEIOFF. This sub
     ''' never calls RefreshTotal itself. Totals change only through SpdInput_On_Genka, and only when
     ''' WW_FLG comes back True.
     ''' </summary>
@@ -269,25 +269,25 @@ Partial Public Class FRM_D06_001
 
         Dim WW_MOVING_TANKA As Decimal
         Try
-            WW_NUM = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_SUR).Dan, m_SpdInfo.Fld(C_COL_SUR).Retu)
-            ' C_COL_NISU is used only when gunyUSE_IRISU_CASE is Ari. Otherwise 0 is passed.
+            WW_NUM = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
+            ' fldId.CASE_SUR is used only when gunyUSE_IRISU_CASE is Ari. Otherwise 0 is passed.
             If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                WW_LOT_GEN_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_NISU).Dan, m_SpdInfo.Fld(C_COL_NISU).Retu)
+                WW_LOT_GEN_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, m_SpdInfo.Fld(fldId.CASE_SUR).Retu)
             End If
-            WW_LOT_GENKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GEN_KBN).Dan, m_SpdInfo.Fld(C_COL_GEN_KBN).Retu)
-            WW_Lot = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_LOT_FL).Dan, m_SpdInfo.Fld(C_COL_LOT_FL).Retu), _
+            WW_LOT_GENKA_KBN = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu)
+            WW_Lot = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu), _
                                       FKDef.genmLotFl)
-            WW_ZAIKO_TANKA_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_ZAIKO_TNK_NUKI).Dan, m_SpdInfo.Fld(C_COL_ZAIKO_TNK_NUKI).Retu)
+            WW_ZAIKO_TANKA_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
             WW_KOTEI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu)
-            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GENKA_HOU).Dan, m_SpdInfo.Fld(C_COL_GENKA_HOU).Retu), _
+            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Dan, m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Retu), _
                                       FKDef.genmGenkaHou)
-            WW_MOVING_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_LOT_GENKA).Dan, m_SpdInfo.Fld(C_COL_LOT_GENKA).Retu)
+            WW_MOVING_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan, m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu)
 
 
             AutoCalc_Genka(WW_NUM, WW_LOT_GENKA_KBN, WW_LOT_GEN_KIN, WW_Lot, WW_ZAIKO_TANKA_NUKI, _
                            WW_KOTEI_TANKA, WW_Genka_Hou, m_Toksk.KNG_HSU_FL, WW_GENKA_TANKA)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GEN_TNK).Dan, m_SpdInfo.Fld(C_COL_GEN_TNK).Retu, WW_GENKA_TANKA, WW_FLG)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GEN_ZEIOFF).Dan, m_SpdInfo.Fld(fldId.GEN_ZEIOFF).Retu, WW_GENKA_TANKA, WW_FLG)
 
             If WW_FLG = True Then
                 Call SpdInput_On_Genka(PI_FirstRow, PI_RefreshTotal)
@@ -337,27 +337,27 @@ Partial Public Class FRM_D06_001
             WW_Retsuban = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(38).Dan, m_SpdInfo.Fld(38).Retu)
             WW_Idx_Denku = FK07.FK07_GetDenkuIdx(m_Denku, WW_Retsuban)
 
-            WW_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_DENKU_CD).Dan, m_SpdInfo.Fld(C_COL_DENKU_CD).Retu)
+            WW_Denku = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
             WW_Hin_Cd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu)
 
 
             WW_Lot_Renban = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(9).Dan, m_SpdInfo.Fld(9).Retu)
 
             WW_KOTEI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(14).Dan, m_SpdInfo.Fld(14).Retu)
-            WW_GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_NISU).Dan, m_SpdInfo.Fld(C_COL_NISU).Retu)
-            WW_ZAIKO_TANKA_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_ZAIKO_TNK_NUKI).Dan, m_SpdInfo.Fld(C_COL_ZAIKO_TNK_NUKI).Retu)
-            WW_NUM = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_SUR).Dan, m_SpdInfo.Fld(C_COL_SUR).Retu)
-            ' WW_TNK_KBN_Hin comes from the C_COL_GEN_KBN cell. Below, "P" takes the item fields
+            WW_GENKA_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, m_SpdInfo.Fld(fldId.CASE_SUR).Retu)
+            WW_ZAIKO_TANKA_NUKI = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+            WW_NUM = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
+            ' WW_TNK_KBN_Hin comes from the fldId.G_TANKA_FL cell. Below, "P" takes the item fields
             ' without JUR and "K" takes the JUR fields.
-            WW_TNK_KBN_Hin = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GEN_KBN).Dan, m_SpdInfo.Fld(C_COL_GEN_KBN).Retu)
+            WW_TNK_KBN_Hin = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu)
             ' WW_MOVING_TANKA starts from the Fld(22) cell. When no branch below matches, that
             ' same value is written back.
             WW_MOVING_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu)
 
-            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GENKA_HOU).Dan, m_SpdInfo.Fld(C_COL_GENKA_HOU).Retu), _
+            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Dan, m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Retu), _
                        FKDef.genmGenkaHou)
 
-            WW_LOT_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_LOT_FL).Dan, m_SpdInfo.Fld(C_COL_LOT_FL).Retu), _
+            WW_LOT_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu), _
                                       FKDef.genmLotFl)
             '以下解紐の場合⇒
             If WW_LOT_FL = FKDef.genmLotFl.Normal And PI_HinStruct.GENKA_HOU = FKDef.genmGenkaHou.StandardCost Then
@@ -373,7 +373,7 @@ Partial Public Class FRM_D06_001
 
                 End Select
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_FIELD_HINMEI_STD_GANKA_TANKA).Dan, m_SpdInfo.Fld(C_FIELD_HINMEI_STD_GANKA_TANKA).Retu, WW_GENKA_TANKA_NUKI)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Standard).Dan, m_SpdInfo.Fld(fldId.GenTnk_Standard).Retu, WW_GENKA_TANKA_NUKI)
 
                 WW_MOVING_TANKA = WW_GENKA_TANKA_NUKI '据却
 
@@ -387,7 +387,7 @@ Partial Public Class FRM_D06_001
                         WW_ZAIKO_TNK_NUKI = PI_HinStruct.ZAIKO_JUR_TNK_NUKI '受注
                 End Select
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_FIELD_ZAIKO_TANKA).Dan, m_SpdInfo.Fld(C_FIELD_ZAIKO_TANKA).Retu, WW_ZAIKO_TNK_NUKI)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_ZaikoTnk).Dan, m_SpdInfo.Fld(fldId.GenTnk_ZaikoTnk).Retu, WW_ZAIKO_TNK_NUKI)
                 WW_MOVING_TANKA = WW_ZAIKO_TNK_NUKI '据却
 
             ElseIf WW_LOT_FL = FKDef.genmLotFl.Lot Then
@@ -428,7 +428,7 @@ Partial Public Class FRM_D06_001
                 End If
 
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_LOT_GENKA).Dan, m_SpdInfo.Fld(C_COL_LOT_GENKA).Retu, WW_LOT_GENKA)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan, m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu, WW_LOT_GENKA)
                 WW_MOVING_TANKA = WW_LOT_GENKA '据却
 
 
@@ -436,20 +436,20 @@ Partial Public Class FRM_D06_001
 
 
 
-            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GENKA_HOU).Dan, m_SpdInfo.Fld(C_COL_GENKA_HOU).Retu), _
+            WW_Genka_Hou = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Dan, m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Retu), _
                                        FKDef.genmGenkaHou)
 
-            WW_LOT_GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_LOT_GENKA).Dan, m_SpdInfo.Fld(C_COL_LOT_GENKA).Retu)
+            WW_LOT_GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan, m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu)
 
             ' The price chosen above goes in as WW_MOVING_TANKA. WW_GENKA_TANKA here is the
-            ' C_COL_NISU cell.
+            ' fldId.CASE_SUR cell.
             AutoCalc_Genka(WW_NUM, WW_TNK_KBN_Hin, WW_GENKA_TANKA, WW_LOT_FL, WW_ZAIKO_TANKA_NUKI, _
                  WW_MOVING_TANKA, WW_Genka_Hou, m_Toksk.KNG_HSU_FL, WW_GenTanka)
 
 
             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(22).Dan, m_SpdInfo.Fld(22).Retu, WW_MOVING_TANKA, WW_FLG)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(C_COL_GEN_TNK).Dan, m_SpdInfo.Fld(C_COL_GEN_TNK).Retu, WW_GenTanka, WW_FLG)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GEN_ZEIOFF).Dan, m_SpdInfo.Fld(fldId.GEN_ZEIOFF).Retu, WW_GenTanka, WW_FLG)
 
             ' WW_FLG is passed to both writes above. SpdInput_On_Genka re-runs only if it is True
             ' afterwards.

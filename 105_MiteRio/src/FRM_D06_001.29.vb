@@ -132,7 +132,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
                 wIrisu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(16).Dan, .Fld(16).Retu)       '入数　
                 '20200219 ミシン 要望 ↓
-                If FKCom.FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
+                If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                     wDmySu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu)          '数量（ケース数）
                 End If
                 '20200219 ミシン 要望 ↑
@@ -193,7 +193,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
                 wTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(17).Dan, .Fld(17).Retu)       '入数
                 '20200219 ミシン 要望 ↓
-                If FKCom.FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
+                If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                     wDmySu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu)          '数量（ケース数）
                 End If
                 '20200219 ミシン 要望 ↑

@@ -488,7 +488,7 @@ Partial Public Class FRM_D06_001
 
                                 ' On a miss the tax setting falls back to SeiqSoto and m_Target is
                                 ' reset, so no keys from an earlier record remain.
-                                SetSelectedIndex_CboTaxProcFl(FKCOM.FKDef.genmTaxProcFl.SeiqSoto)
+                                SetSelectedIndex_CboTaxProcFl(FKDef.genmTaxProcFl.SeiqSoto)
 
                                 m_Target.Initialize()
 
@@ -508,7 +508,7 @@ Partial Public Class FRM_D06_001
                         txtTokskNm1.Text = ""
                         txtTokskNm2.Text = ""
 
-                        SetSelectedIndex_CboTaxProcFl(FKCOM.FKDef.genmTaxProcFl.SeiqSoto)
+                        SetSelectedIndex_CboTaxProcFl(FKDef.genmTaxProcFl.SeiqSoto)
 
                         m_Target.Initialize()
 
@@ -539,7 +539,7 @@ Partial Public Class FRM_D06_001
                     e.Handled = True
 
                     '参照（受・売伝で使用された見積データは選択不可）
-                    Dim nRet As Integer = FK03Mit.ShowSansyo(Me, wMitList, FK03Mit.genmFK03MitStateBit.SeiqKanryoOrJyutyu_uriden_arigai, FK03Mit.genmFK03InitialCond_JyuRelayFl.Nasi, False, FK01_Kengen_CanUse(m_nKyokaKbn_MitDsp) And FK01_Kengen_CanSyokai(m_nKyokaKbn_MitDsp), FK03Mit.genmFK03MitInitialCond_LogData.OutOfUse)
+                    Dim nRet As Integer = FK03Mit.ShowSansyo(Me, wMitList, FK03Mit.genmFK03MitStateBit.Any, FK03Mit.genmFK03InitialCond_JyuRelayFl.Nasi, False, FK01_Kengen_CanUse(m_nKyokaKbn_MitDsp) And FK01_Kengen_CanSyokai(m_nKyokaKbn_MitDsp), FK03Mit.genmFK03MitInitialCond_LogData.OutOfUse)
                     Call FK01.FK01_FncToTopGamen(Me.Handle, "")
 
                     If nRet = 0 Then
@@ -668,7 +668,7 @@ Partial Public Class FRM_D06_001
                                 txtTokskNm1.Text = ""
                                 txtTokskNm2.Text = ""
 
-                                SetSelectedIndex_CboTaxProcFl(FKCOM.FKDef.genmTaxProcFl.SeiqSoto)
+                                SetSelectedIndex_CboTaxProcFl(FKDef.genmTaxProcFl.SeiqSoto)
 
                                 m_Target.Initialize()
 

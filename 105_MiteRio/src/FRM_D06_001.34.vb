@@ -13,7 +13,7 @@ Partial Public Class FRM_D06_001
     ''' <returns>チェック結果(0:正常、0以外:エラー)</returns>
     Private Function ErrCheck_2(ByRef PO_FocusCtl As Control, ByRef PO_ErrRow As Integer, ByRef PO_ErrCol As Integer, ByRef PO_ErrMsg As String) As Integer
         ' Checks the header, every line not marked for deletion, the line count and the customer's
-        ' credit limit, and stops at the first error. It returns Com.C_OK only when every check
+        ' credit limit, and stops at the first error. It returns FK02.C_OK only when every check
         ' passes or every warning is accepted. Otherwise it returns -255 with the focus control,
         ' or the spreadsheet row and column, to jump to. PO_ErrMsg may be empty when the user
         ' declined a warning. ret stays -255 until the last step, so every early Return means
@@ -67,7 +67,7 @@ Partial Public Class FRM_D06_001
                     ' status fails with PO_ErrMsg as GetDenpyoLst left it.
                     Case 15
                         '問題なし（存在しない受注No）
-                    Case Com.C_OK
+                    Case FK02.C_OK
                         If MessageBox.Show("入力された受注Noは既に存在していますが、" & vbCr & vbLf & _
                                 "この受注Noで新規伝票の登録を続行しますか？", _
                                 C_GAMEN_NAME _
@@ -210,7 +210,7 @@ Partial Public Class FRM_D06_001
                         ' expense-product check must stay behind it.
                         sts = FK02.FK02_Search_Hin(m_JyuNew.Bd(i).HIN_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
                         Select Case sts
-                            Case Com.C_OK
+                            Case FK02.C_OK
                                 'do nothing
                             Case Else
                                 PO_ErrRow = DatIdx + m_SpdInfo.Fld(3).Dan
@@ -223,7 +223,7 @@ Partial Public Class FRM_D06_001
                                 Return ret
                         End Select
                         '仕入経費用商品チェック
-                        If FK02.gusrFK02_Hin.SYOKEIHI_FL = FKDef.genmSyokeihiFl.Yes Then
+                        If FK02.gusrFK02_Hin.SYOKEIHI_FL = CLS_M52_Hin.enmFindSyokeihiKbn.Syokeihi Then
                             '仕入経費用商品は受注伝票では使用不能
                             PO_ErrRow = DatIdx + m_SpdInfo.Fld(3).Dan
                             PO_ErrCol = m_SpdInfo.Fld(3).Retu
@@ -382,7 +382,7 @@ Partial Public Class FRM_D06_001
                     '倉庫の在庫チェック
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                         If Trim(m_JyuNew.Bd(i).SOUKO_CD) <> "" Then
-                            If FK01.gunyCHECK_ZAIKO <> FKDef.genmCheck3Type.None Then
+                            If FK01.gunyCHECK_ZAIKO <> FKDef.genmCheck3Type.Nasi Then
                                 '伝票区分が発注、仕入、品代振替の時在庫取得日を設定
                                 Select Case Trim(m_JyuNew.Bd(i).DENKU_CD)
                                     Case "410", "420", "430"
@@ -404,7 +404,7 @@ Partial Public Class FRM_D06_001
                                             sts = ZaikoCheckLot(Bd.SOUKO_CD, Bd.SOUKO_RM, Bd.HIN_CD, Bd.LOT_RENBAN, Bd.NOUKI_YMD, PO_ErrMsg)
                                             Bd = Nothing
                                             Select Case sts
-                                                Case Com.C_OK
+                                                Case FK02.C_OK
                                                     GoTo OKZaikoLot
                                                 Case 100, 200
                                                     '在庫不足時は下の処理へ
@@ -463,7 +463,7 @@ OKZaikoLot:
                                             sts = ZaikoCheck(Bd.SOUKO_CD, Bd.SOUKO_RM, Bd.HIN_CD, CheckYMD, PO_ErrMsg)
                                             Bd = Nothing
                                             Select Case sts
-                                                Case Com.C_OK
+                                                Case FK02.C_OK
                                                     GoTo OKZaiko
                                                 Case 100, 200
                                                     '在庫不足時は下の処理へ
@@ -524,7 +524,7 @@ OKZaiko:
                         Dim TankaSigh As String
                         Dim KinSign As String
                         Select Case m_Denku(DenkuIdx).SUR_FUGO
-                            Case FKDef.genmPlusMinusType.Plus
+                            Case FKDef.genmFugoHenkan.Plus
                                 SuuSign = "+"
                                 ' Plus and Minus accept zero and flag only the opposite sign. Any
                                 ' other setting requires zero.
@@ -534,7 +534,7 @@ OKZaiko:
                                 If SurEnb AndAlso m_JyuNew.Bd(i).SUR < 0 Then
                                     SignErr = True
                                 End If
-                            Case FKDef.genmPlusMinusType.Minus
+                            Case FKDef.genmFugoHenkan.Minus
                                 SuuSign = "-"
                                 If JurEnb AndAlso m_JyuNew.Bd(i).JUR > 0 Then
                                     SignErr = True
@@ -552,7 +552,7 @@ OKZaiko:
                                 End If
                         End Select
                         Select Case m_Denku(DenkuIdx).TANKA_FUGO
-                            Case FKDef.genmPlusMinusType.Plus
+                            Case FKDef.genmFugoHenkan.Plus
                                 TankaSigh = "+"
                                 If GenTankaEnb AndAlso m_JyuNew.Bd(i).GENTANKA < 0 Then
                                     SignErr = True
@@ -560,7 +560,7 @@ OKZaiko:
                                 If TankaEnb AndAlso m_JyuNew.Bd(i).TANKA < 0 Then
                                     SignErr = True
                                 End If
-                            Case FKDef.genmPlusMinusType.Minus
+                            Case FKDef.genmFugoHenkan.Minus
                                 TankaSigh = "-"
                                 If GenTankaEnb AndAlso m_JyuNew.Bd(i).GENTANKA > 0 Then
                                     SignErr = True
@@ -581,7 +581,7 @@ OKZaiko:
                         If m_Denku(DenkuIdx).SUR_FUGO = 0 OrElse _
                             m_Denku(DenkuIdx).TANKA_FUGO = 0 Then
                             Select Case m_Denku(DenkuIdx).KNG_FUGO
-                                Case FKDef.genmPlusMinusType.Plus
+                                Case FKDef.genmFugoHenkan.Plus
                                     KinSign = "+"
                                     If GenKinEnb AndAlso m_JyuNew.Bd(i).GEN_ZEIOFF < 0 Then
                                         SignErr = True
@@ -589,7 +589,7 @@ OKZaiko:
                                     If KinEnb AndAlso m_JyuNew.Bd(i).KIN < 0 Then
                                         SignErr = True
                                     End If
-                                Case FKDef.genmPlusMinusType.Minus
+                                Case FKDef.genmFugoHenkan.Minus
                                     KinSign = "-"
                                     If GenKinEnb AndAlso m_JyuNew.Bd(i).GEN_ZEIOFF > 0 Then
                                         SignErr = True
@@ -608,7 +608,7 @@ OKZaiko:
                             End Select
                         Else
                             Select Case m_Denku(DenkuIdx).KNG_FUGO
-                                Case FKDef.genmPlusMinusType.Plus, FKDef.genmPlusMinusType.Minus
+                                Case FKDef.genmFugoHenkan.Plus, FKDef.genmFugoHenkan.Minus
                                     ' When both quantity and price carry a sign, KNG_FUGO only
                                     ' decides whether the amount may be non-zero. The expected
                                     ' sign comes from quantity times price: quantity "-" and price
@@ -676,7 +676,7 @@ OKZaiko:
                     '原価割れチェック(仕入または振替時)
                     Select Case Trim(m_JyuNew.Bd(i).DENKU_CD)
                         Case "410", "420", "430"
-                            If FK01.gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.None Then
+                            If FK01.gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.Nasi Then
                                 ' Only a cost strictly above the amount counts; equal values pass.
                                 ' Both are compared as signed values as entered.
                                 If m_JyuNew.Bd(i).GEN_ZEIOFF > m_JyuNew.Bd(i).KIN Then
@@ -739,7 +739,7 @@ OKZaiko:
             '掛売り・前受けの得意先のみチェックを行う。（GENKAKE_FL)
             '
             If m_Seqsk.YSN_T_DAY.Trim <> "" OrElse m_Seqsk.YSN_R_DAY.Trim <> "" Then
-                If FK01.gunyCHECK_YOSINGAKU <> FKDef.genmCheck3Type.None Then
+                If FK01.gunyCHECK_YOSINGAKU <> FKDef.genmCheck3Type.Nasi Then
                     If m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Kake OrElse m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Mae Then
                         '与信限度額のチェックを行う
                         Dim Saiken As New FK20.typFK20Saiken
@@ -751,7 +751,7 @@ OKZaiko:
                         Select Case sts
                             Case 15
                                 '問題なし、次の処理へ続行
-                            Case Com.C_OK
+                            Case FK02.C_OK
                                 ' JYU_YOSHIN_CHECK 0 compares the net receivable with the limit;
                                 ' any other value uses the operating receivable. A balance equal
                                 ' to the limit passes.
@@ -840,7 +840,7 @@ OKZaiko:
                     End If
                 End If
             End If
-            ret = Com.C_OK
+            ret = FK02.C_OK
         Catch ex As Exception
             ' A StackTrace taken here has this method as frame 0, so the message adds the form
             ' class and this method's name to the exception text. ret is still -255.

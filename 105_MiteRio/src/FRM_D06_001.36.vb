@@ -576,11 +576,11 @@ Partial Public Class FRM_D06_001
                 Return
             End If
 
-            If Me.m_nSokudenType <> enmSokudenType.Non Then
+            If Me.m_nSokudenType <> enmSokudenType.None Then
                 SokuDen_NOWait()
             End If
 
-            If Me.m_nSokudenType_Gai <> enmSokudenType_Gai.Non Then
+            If Me.m_nSokudenType_Gai <> enmSokudenType_Gai.None Then
                 SokuDen_NOWait_Gai()
             End If
 

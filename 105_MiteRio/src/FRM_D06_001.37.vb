@@ -97,14 +97,14 @@ Partial Public Class FRM_D06_001
         Try
 
             Select Case m_BgKousin.Result
-                ' Screen reset happens only for success or success with warnings. Any other result
+                ' Screen reset happens only for Ok or Warikomi (changed by another terminal). Any other result
                 ' skips straight to Finally with the mode unchanged.
-                Case bgKousinResult.Succeeded, bgKousinResult.SucceededExceptWarning
+                Case bgKousinResult.Ok, bgKousinResult.Warikomi
 
                     '複写新規の時に、複写元の伝票削除
                     If m_BgKousin.TaskType = bgKousinType.DataInsert AndAlso _
                        m_bCopyAddExMode = True AndAlso _
-                       m_BgKousin.Result = bgKousinResult.Succeeded Then
+                       m_BgKousin.Result = bgKousinResult.Ok Then
                         If MessageBox.Show("複写元の伝票を削除しますか？" & vbCrLf & vbCrLf & _
                             "（｢はい｣を押した場合は、複写元の伝票を削除モードで自動表示" & vbCrLf & _
                             "　しますので、そこで[更新]ボタンを押せば削除されます。）", _
@@ -121,14 +121,14 @@ Partial Public Class FRM_D06_001
                         Case bgKousinType.DataInsert
                             '新規モードに変更（初期化）
                             Call SubChangeMode(MyMode.Add_1)
-                            If m_BgKousin.Result = bgKousinResult.Succeeded Then
+                            If m_BgKousin.Result = bgKousinResult.Ok Then
                                 '次伝票を採番しておく
                                 m_KjnDate.DefaultDenYmd = m_JyuNew.DEN_YMD
                                 m_Target.JDATA_NO = 0
 
                             End If
                             If m_Saiban.SAIBANHOU <> FKDef.genmSaibanHou.Nyuryoku Then
-                                If m_BgKousin.Result = bgKousinResult.Succeeded Then
+                                If m_BgKousin.Result = bgKousinResult.Ok Then
                                     ' When the number is not entered by hand, the next order
                                     ' number is proposed as the saved one plus 1, e.g. 1234
                                     ' becomes "1235". CInt throws if JYU_NO is not numeric, and
@@ -206,7 +206,7 @@ Partial Public Class FRM_D06_001
 
             '自動伝票箱
             If m_bAutoDenpyoBox = True Then
-                If m_BgKousin.Result = bgKousinResult.Succeeded Then
+                If m_BgKousin.Result = bgKousinResult.Ok Then
                     If m_Mode = MyMode.Edit_1 OrElse m_Mode = MyMode.Delete_1 Then
                         Call txtJyuNo_KeyDown(txtJyuNo, New KeyEventArgs(Keys.F4))
                     End If

@@ -29,8 +29,8 @@ Partial Public Class FRM_D06_001
                     gusrFK02_TokskCdTop = PrevValue
                     ' Both the search and the master lookup must succeed. The fields are then read
                     ' from m_Toksk.
-                    If FK02_Search_Toksk(txtTokskCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = c_NO_ERROR _
-                        AndAlso GetTokskStruct(gusrFK02_Toksk.TOKSK_CD, "", defFindSiyoKbn.SiyoOn) = c_NO_ERROR Then
+                    If FK02_Search_Toksk(txtTokskCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = FK02.C_OK _
+                        AndAlso GetTokskStruct(gusrFK02_Toksk.TOKSK_CD, "", defFindSiyoKbn.SiyoOn) = FK02.C_OK Then
                         With m_Toksk
                             txtTokskCd.Text = .CD.Trim
                             ' Clearing Modified stops Validating from looking up the same code
@@ -62,8 +62,8 @@ Partial Public Class FRM_D06_001
                         '  今も起こり得る為、念のため残しておく（U_04296）
                         ' →検索入力に切り替える（U_17176）
                         gusrFK02_TokskCdTop = PrevValue
-                        If FK02_Search_Toksk(txtTokskCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = c_NO_ERROR _
-                            AndAlso GetTokskStruct(gusrFK02_Toksk.TOKSK_CD, "", defFindSiyoKbn.SiyoOn) = c_NO_ERROR Then
+                        If FK02_Search_Toksk(txtTokskCd.Text, True, FK02Siyokbn.SiyoOn, m_sKnskInitJigyouCd, 0, 0) = FK02.C_OK _
+                            AndAlso GetTokskStruct(gusrFK02_Toksk.TOKSK_CD, "", defFindSiyoKbn.SiyoOn) = FK02.C_OK Then
                             With m_Toksk
                                 txtTokskCd.Text = .CD.Trim
                                 txtTokskCd.Modified = False
@@ -96,7 +96,7 @@ Partial Public Class FRM_D06_001
         ' Codes set in code with Modified cleared are not looked up again.
         If txtTokskCd.Modified = True Then
             If txtTokskCd.Text <> "" Then
-                If GetTokskStruct(txtTokskCd.Text, "", defFindSiyoKbn.SiyoOn) = c_NO_ERROR Then
+                If GetTokskStruct(txtTokskCd.Text, "", defFindSiyoKbn.SiyoOn) = FK02.C_OK Then
                     With m_Toksk
                         txtTokskCd.Text = .CD.Trim
                         txtTokskNm1.Text = .NM1.Trim
@@ -205,7 +205,7 @@ Partial Public Class FRM_D06_001
             rec.YSN_R_GAK = m_Seqsk.YSN_R_GAK                    '債権消去時 日単位＆未定の予約金額(債権残高)
             rec.TAX_HSU_FL = m_Toksk.TAX_HSU_FL                   '端数処理区分
 
-            If CalcTokskSaiken(txtDenYmd.Text, rec, sErrMsg) <> c_NO_ERROR Then
+            If CalcTokskSaiken(txtDenYmd.Text, rec, sErrMsg) <> FK02.C_OK Then
                 sErrMsg = "得意先債権情報の取得に失敗しました。" & vbCrLf & vbCrLf & sErrMsg
                 ' GoTo leaves the Try, so Finally still shows sErrMsg before returning -255.
                 GoTo STEP_EXIT
@@ -238,7 +238,7 @@ Partial Public Class FRM_D06_001
             PO_usrSaiken = rec.Clone
             '###########################################################################################################################################
 
-            ret = c_NO_ERROR
+            ret = FK02.C_OK
 
         Catch ex As Exception
 
@@ -286,7 +286,7 @@ STEP_EXIT:
                 If txtTanCd.ReadOnly = False Then
                     e.Handled = True
 
-                    If FK02_Search_Tanto(txtTanCd.Text, True, FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = c_NO_ERROR Then
+                    If FK02_Search_Tanto(txtTanCd.Text, True, FK02Siyokbn.SiyoOn, "", m_sKnskInitJigyouCd) = FK02.C_OK Then
                         ' Compared before overwriting, so the update button is enabled only when
                         ' the staff code actually changes.
                         If txtTanCd.Text <> gusrFK02_Tanto.TAN_CD Then
@@ -312,7 +312,7 @@ STEP_EXIT:
 
         If txtTanCd.Modified = True Then
             If txtTanCd.Text <> "" Then
-                If FK02_Search_Tanto(txtTanCd.Text, False, FK02Siyokbn.SiyoOn, "", "") = c_NO_ERROR Then
+                If FK02_Search_Tanto(txtTanCd.Text, False, FK02Siyokbn.SiyoOn, "", "") = FK02.C_OK Then
                     m_Tanto = gusrFK02_Tanto
                     With m_Tanto
                         txtTanCd.Text = .TAN_CD
@@ -365,7 +365,7 @@ STEP_EXIT:
                     m_Target.TAX_PROC_FL = g_nTaxProcFl
 
                     ChangeKosinBtnStateToCanUse()  '内消費税再計算(税率変更)可能にする
-                    If RefreshHdAndBd_on_TaxProcFlChanged(nTaxProcFlBefore, sErrMsg) <> c_NO_ERROR Then
+                    If RefreshHdAndBd_on_TaxProcFlChanged(nTaxProcFlBefore, sErrMsg) <> FK02.C_OK Then
                         bInitErr = True  'メニューに戻るレベル
                         ' Exit Sub still runs Finally, which switches to InitErr before showing
                         ' the two messages.
@@ -431,7 +431,7 @@ STEP_EXIT:
 
         Try
             PO_ErrMsg = ""
-            ' An empty detail list changes nothing and still returns c_NO_ERROR.
+            ' An empty detail list changes nothing and still returns FK02.C_OK.
             For i As Integer = 0 To m_JyuNew.Bd.Count - 1
                 recBd = m_JyuNew.Bd(i)
                 ' This is an exact, case-sensitive match. For JPY, and when the rate is 0, KIN is
@@ -456,7 +456,7 @@ STEP_EXIT:
                 m_JyuNew.Bd(i) = recBd
             Next
 
-            ret = c_NO_ERROR
+            ret = FK02.C_OK
 
         Catch ex As Exception
 

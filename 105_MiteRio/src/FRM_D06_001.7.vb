@@ -1,4 +1,4 @@
-Imports FarPoint.Win.Spread
+﻿Imports FarPoint.Win.Spread
 Imports GrapeCity.Win.Editors
 
 Partial Class FRM_D06_001
@@ -10,8 +10,6 @@ Partial Class FRM_D06_001
 #Region " モジュールスコープ変数 "
     '画面名
 
-    '品マス起動用
-    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 
     'スプレッドコントロール情報
 
@@ -64,7 +62,7 @@ Partial Class FRM_D06_001
                 Case Keys.F3
                     Select Case CInt(txtEditorStr_Cd.Tag)
 
-                        Case CInt(enmItiranHead.HIN_CD)
+                        Case CInt(fldId.HIN_CD)
                             '品マスタを起動する
                             If txtEditorStr_Cd.Text.Trim <> "" AndAlso FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) Then
                                 ' Handled only when maintenance is launched. With an empty code or
@@ -73,7 +71,7 @@ Partial Class FRM_D06_001
                                 KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtEditorStr_Cd.Text.Trim)
                             End If
 
-                        Case CInt(enmItiranHead.LOT_NO)  'ロット
+                        Case CInt(fldId.LOT_NO)  'ロット
                             ' The lot list opens only when the field-48 cell of this record holds
                             ' 1. Otherwise F3 stays unhandled and goes on to FncItiranKeyDown.
                             If GetCellValue_Integer(spd1_Main, nStartRow + m_SpdInfo.Fld(48).Dan, _
@@ -107,7 +105,7 @@ Partial Class FRM_D06_001
                     Select Case CInt(txtEditorStr_Cd.Tag)
 
 
-                        Case CInt(enmItiranHead.HIN_CD)
+                        Case CInt(fldId.HIN_CD)
                             '品検索
                             '　スペースキー：ガイダンスなしで検索起動する
                             '　F4：複数選択の検索を起動する
@@ -204,7 +202,7 @@ Partial Class FRM_D06_001
                         ' filtered by the operator's office. With any other value, F4 opens the
                         ' stock list instead, and Space opens the warehouse search without the
                         ' ReadOnly check.
-                        Case CInt(enmItiranHead.SOUKO_CD)   '倉庫コード
+                        Case CInt(fldId.SOUKO_CD)   '倉庫コード
 
                             'スプレッドは集計行を含めカウントされていない、動的な行追加を考慮するため
                             '現在の段開始行（集計行を詰めたものとして）から取得する
@@ -286,7 +284,7 @@ Partial Class FRM_D06_001
                                 End If
 
                             End If
-                        Case CInt(enmItiranHead.LOT_NO) 'ロット
+                        Case CInt(fldId.LOT_NO) 'ロット
                             'スプレッドは集計行を含めカウントされていない、動的な行追加を考慮するため
                             '現在の段開始行（集計行を詰めたものとして）から取得する
                             If GetCellValue_Integer(spd1_Main, nStartRow + m_SpdInfo.Fld(48).Dan, _
@@ -313,7 +311,7 @@ Partial Class FRM_D06_001
                             End If
 
 
-                        Case CInt(enmItiranHead.SIRSK_CD)
+                        Case CInt(fldId.SIRSK_CD)
                             '仕入先検索
                             '編集可能なセルにのみ有効とする
                             If Not txtEditorStr_Cd.ReadOnly Then
@@ -340,7 +338,7 @@ Partial Class FRM_D06_001
 
                 Case Keys.Back, Keys.Delete
                     Select Case CInt(txtEditorStr_Cd.Tag)
-                        Case CInt(enmItiranHead.LOT_NO)  'ロット
+                        Case CInt(fldId.LOT_NO)  'ロット
                             ' The key is consumed, so Back and Delete clear the whole lot code and
                             ' its stored lot data instead of one character.
                             e.Handled = True
@@ -358,7 +356,7 @@ Partial Class FRM_D06_001
                     If Not txtEditorStr_Cd.ReadOnly Then
                         Select Case CInt(txtEditorStr_Cd.Tag)
 
-                            Case CInt(enmItiranHead.HIN_CD)
+                            Case CInt(fldId.HIN_CD)
                                 '入力されたコードで品を確定する
                                 If txtEditorStr_Cd.Modified AndAlso txtEditorStr_Cd.Text <> "" Then
                                     ' Modified is False when the text came from a lookup, so an
@@ -427,7 +425,7 @@ Partial Class FRM_D06_001
                                     End If
                                 End If
 
-                            Case CInt(enmItiranHead.SOUKO_CD)   '倉庫コード
+                            Case CInt(fldId.SOUKO_CD)   '倉庫コード
                                 '入力されたコードで倉庫を確定する
                                 If txtEditorStr_Cd.Modified AndAlso txtEditorStr_Cd.Text <> "" Then
                                     ' Unlike the Space/F4 search, no office filter is passed here.
@@ -537,10 +535,10 @@ Partial Class FRM_D06_001
 
                     Select Case CInt(txtEditorStr_Nm.Tag)
 
-                        Case CInt(enmItiranHead.TEKI_NM) '適用
+                        Case CInt(fldId.HIN_NM1) '適用
                             '取引区分が「490」の場合のみ適用検索を行う
-                            If GetCellValue_String(spd1_Main, nStartRow + m_SpdInfo.Fld(enmItiranHead.TORIHIKI_KBN).Dan, _
-                                                   m_SpdInfo.Fld(enmItiranHead.TORIHIKI_KBN).Retu) = "490" Then
+                            If GetCellValue_String(spd1_Main, nStartRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, _
+                                                   m_SpdInfo.Fld(fldId.DENKU_CD).Retu) = "490" Then
 
                                 ' The search starts from txtTekiCd, and the update button is
                                 ' enabled only when the chosen code differs from it. The name cell
@@ -554,7 +552,7 @@ Partial Class FRM_D06_001
                                     'セルの内容をエディタに反映する
                                     EditorUpdateFromCell()
                                     '-- 適用名称設定
-                                    SetCellValue_String(spd1_Main, nStartRow + m_SpdInfo.Fld(enmItiranHead.TEKI_NM).Dan, m_SpdInfo.Fld(enmItiranHead.TEKI_NM).Retu, _
+                                    SetCellValue_String(spd1_Main, nStartRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, _
                                                         FK02.gusrFK02_Tekiyou.TEKI_NM1 + FK02.gusrFK02_Tekiyou.TEKI_NM2, True)
 
                                 End If
@@ -598,7 +596,7 @@ Partial Class FRM_D06_001
                     'とりあえずこれは残しておく
                     Select Case CInt(txtEditorStr_Nm.Tag)
 
-                        Case CInt(enmItiranHead.SIRE_NM)
+                        Case CInt(fldId.BIKOU)
                     End Select
 
                 ' The nStartRow >= DanSuu check below ensures a previous record exists. In the
@@ -610,12 +608,12 @@ Partial Class FRM_D06_001
 
                         Select Case CInt(txtEditorStr_Nm.Tag)
 
-                            Case CInt(enmItiranHead.TEKI_NM) '適用
+                            Case CInt(fldId.HIN_NM1) '適用
                                 e.Handled = True
 
                                 ' Reads the same field one record up. For example, with DanSuu 2,
                                 ' nStartRow 6 and Dan 1, row 5 is read.
-                                NM1 = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(enmItiranHead.TEKI_NM).Dan, m_SpdInfo.Fld(enmItiranHead.TEKI_NM).Retu)
+                                NM1 = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu)
 
                                 With txtEditorStr_Nm
                                     .Text = NM1
@@ -624,10 +622,10 @@ Partial Class FRM_D06_001
                                 CellUpdateFromEditor(Nothing)
                                 txtEditorStr_Nm.Modified = False
 
-                            Case CInt(enmItiranHead.TEKI_NMR) '適用
+                            Case CInt(fldId.KIKAKU) '適用
                                 e.Handled = True
 
-                                TANI = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(enmItiranHead.TEKI_NMR).Dan, m_SpdInfo.Fld(enmItiranHead.TEKI_NMR).Retu)
+                                TANI = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.KIKAKU).Dan, m_SpdInfo.Fld(fldId.KIKAKU).Retu)
 
                                 With txtEditorStr_Nm
                                     .Text = TANI
@@ -636,10 +634,10 @@ Partial Class FRM_D06_001
                                 CellUpdateFromEditor(Nothing)
                                 txtEditorStr_Nm.Modified = False
 
-                            Case CInt(enmItiranHead.SIRSK_CD) '仕入先
+                            Case CInt(fldId.SIRSK_CD) '仕入先
                                 e.Handled = True
 
-                                CD = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(enmItiranHead.SIRSK_CD).Dan, m_SpdInfo.Fld(enmItiranHead.SIRSK_CD).Retu)
+                                CD = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.SIRSK_CD).Dan, m_SpdInfo.Fld(fldId.SIRSK_CD).Retu)
 
                                 With txtEditorStr_Cd
                                     .Text = CD
@@ -648,10 +646,10 @@ Partial Class FRM_D06_001
                                 CellUpdateFromEditor(Nothing)
                                 txtEditorStr_Cd.Modified = False
 
-                            Case CInt(enmItiranHead.SIRE_NM)
+                            Case CInt(fldId.BIKOU)
                                 e.Handled = True
 
-                                TANI_NM = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(enmItiranHead.SIRE_NM).Dan, m_SpdInfo.Fld(enmItiranHead.SIRE_NM).Retu)
+                                TANI_NM = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu)
 
                                 With txtEditorStr_Nm
                                     .Text = TANI_NM
@@ -660,10 +658,10 @@ Partial Class FRM_D06_001
                                 CellUpdateFromEditor(Nothing)
                                 txtEditorStr_Nm.Modified = False
 
-                            Case CInt(enmItiranHead.SIRE_NMR)
+                            Case CInt(fldId.BIKOU2)
                                 e.Handled = True
 
-                                TANI_NM = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(enmItiranHead.SIRE_NMR).Dan, m_SpdInfo.Fld(enmItiranHead.SIRE_NMR).Retu)
+                                TANI_NM = GetCellValue_String(spd1_Main, nStartRow - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU2).Dan, m_SpdInfo.Fld(fldId.BIKOU2).Retu)
 
                                 With txtEditorStr_Nm
                                     .Text = TANI_NM
@@ -707,7 +705,7 @@ Partial Class FRM_D06_001
         Dim sMsg As String = ""
         Try
             Select Case CInt(txtEditorStr_Nm.Tag)
-                Case CInt(enmItiranHead.TORIHIKI_KBN1) '取引区分１
+                Case CInt(fldId.G_TANKA_FL) '取引区分１
                     Select Case e.Result
                         ' Only a whole text equal to P or K is accepted, so at most one character
                         ' can be entered. An empty result is refused too, which blocks deleting
@@ -719,7 +717,7 @@ Partial Class FRM_D06_001
                             e.Cancel = True
                             Exit Sub
                     End Select
-                Case CInt(enmItiranHead.UPDATE_KBN) '更新区分
+                Case CInt(fldId.TANKA_FL) '更新区分
                     Select Case e.Result
                         ' Same rule with P, C or K: one accepted character, and the field cannot
                         ' be emptied by editing.

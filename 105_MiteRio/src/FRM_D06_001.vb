@@ -150,11 +150,8 @@ Partial Public Class FRM_D06_001
 	''' <summary>消費税レコード配列</summary>
 	Private m_KazeiAll() As MDL_FK14.gtypFK14Kazei
 
-	''' <summary>
-	''' A List field is Nothing until assigned. Any read that can happen before it is filled must
-	''' check for Nothing.
-	''' </summary>
-	Private m_TukaLst As List(Of MDL_FK25.gtypFK25Tuka)
+	''' <summary>通貨コンボリスト</summary>
+	Private m_TukaLst As New List(Of MDL_FK25.gtypFK25Tuka)
 
 	''' <summary>伝票情報</summary>
 	Private m_Saiban As FK01.typSaiban
@@ -202,21 +199,17 @@ Partial Public Class FRM_D06_001
 
 	''' <summary>データ更新用</summary>
 	''' <remarks>編集前の消費税行のデータ</remarks>
-	Private m_TaxLineOldData As List(Of CLS_D06_Jyu.gtypJyuBd)
+	Private m_TaxLineOldData As New List(Of CLS_D06_Jyu.gtypJyuBd)
 
-	''' <summary>
-	''' Same element type as m_TaxLineOldData, kept in a separate list. Like it, the field is
-	''' Nothing until assigned.
-	''' </summary>
-	Private m_NebikiLineOldData As List(Of CLS_D06_Jyu.gtypJyuBd)
+	''' <summary>データ更新用</summary>
+	''' <remarks>編集前の値引行のデータ</remarks>
+	Private m_NebikiLineOldData As New List(Of CLS_D06_Jyu.gtypJyuBd)
 
 	''' <summary>合計項目の値を保持</summary>
 	Private m_BdTotal As typBdTotal
 
-	''' <summary>
-	''' Nothing until assigned, like the other List fields.
-	''' </summary>
-	Private m_SyukkaByJMeiSeq As List(Of typSyukkaByJMeiSeq)
+	''' <summary>出荷指図情報（受注明細通番ごと）</summary>
+	Private m_SyukkaByJMeiSeq As New List(Of typSyukkaByJMeiSeq)
 	Private m_sZaikoSurFormat As String
 
 	''' <summary>

@@ -261,11 +261,11 @@ Partial Public Class FRM_D11_001
 
                 '単項目セル数
                 .FldCnt_Dsp = 33    '表示する項目数（単項目見出し項目数ではないのに注意！）
-                ' FldCnt_All is taken from the enum value PROC_END, and the ReDim sizes Fld as 0
-                ' to PROC_END - 1, so fldId values are used directly as array indices. The enum
-                ' must therefore stay contiguous from 0, with PROC_END last and not a field
+                ' FldCnt_All is taken from the enum value Count_All, and the ReDim sizes Fld as 0
+                ' to Count_All - 1, so fldId values are used directly as array indices. The enum
+                ' must therefore stay contiguous from 0, with Count_All last and not a field
                 ' itself.
-                .FldCnt_All = fldId.PROC_END '見出し単項目数を含めたスプレッド上の項目数
+                .FldCnt_All = fldId.Count_All '見出し単項目数を含めたスプレッド上の項目数
 
                 ReDim .Fld(.FldCnt_All - 1)
 
@@ -280,10 +280,10 @@ Partial Public Class FRM_D11_001
             '----------------------------------------------------------------------
             '単項目セルの情報設定
             '----------------------------------------------------------------------
-            For p_Fld = 0 To fldId.GENKA_KEI
+            For p_Fld = 0 To fldId.HAIFU_KIN
 
-                ' This loop covers fldId values 0 through GENKA_KEI, the displayed fields. The
-                ' second loop covers CAP_SIIRE_TANKA through PROC_END - 1. An enum value outside
+                ' This loop covers fldId values 0 through HAIFU_KIN, the displayed fields. The
+                ' second loop covers HIN_SYU_CD through Count_All - 1. An enum value outside
                 ' both ranges is never initialized here. A value inside a range but without its
                 ' own Case branch stops setup through Case Else.
                 With m_SpdInfo.Fld(p_Fld)
@@ -296,13 +296,13 @@ Partial Public Class FRM_D11_001
                     .IsDisp = True                          '表示項目かどうか
                     .IsSkip = False                         'スキップ対象項目かどうか
                     ' Displayed fields default to not editable on the new-input row. Only
-                    ' NOUHIN_BEYESSEL, URIKAKE_CD, SIIRESAKI_CD, SIIRESAKI_NM1, SIIRESAKI_KBN and
-                    ' SIIRE_TENKAI_CHK override this.
+                    ' DENKU_RM, HIN_CD, BIKOU, BIKOU2, UGSF_FL and
+                    ' CHECK_MK override this.
                     .CanEditAsNewRow = False                '新規入力行を編集できるかどうか
 
                     Select Case p_Fld
 
-                        Case fldId.CHK
+                        Case fldId.DelChk
 
                             ' RowSpan 2 makes the check box fill both tiers of column 0, so no
                             ' other field may be placed at column 0, tier 1.
@@ -317,7 +317,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = False
 
-                        Case fldId.DENSYU
+                        Case fldId.JYU_NO
 
                             .Retu = 1
                             .Dan = 0
@@ -327,7 +327,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.GYOU_NO
+                        Case fldId.JLINE_NO
 
                             .Retu = 1
                             .Dan = 1
@@ -339,7 +339,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = 0
 
 
-                        Case fldId.NOUHIN_BEYESSEL     'Vessel
+                        Case fldId.DENKU_RM
                             .Retu = 2
                             .Dan = 0
 
@@ -350,7 +350,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.URIKAKE_CD           'Tracking Number
+                        Case fldId.HIN_CD
                             .Retu = 3
                             .Dan = 0
 
@@ -360,18 +360,18 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.URIKAKE_NM1
+                        Case fldId.HIN_NM1
                             .Retu = 3
                             .Dan = 1
                             ' Spanning columns 3 and 4 on tier 1 takes column 4, tier 1, which is
-                            ' why URIKAKE_NM2 uses only column 4, tier 0.
+                            ' why KIKAKU uses only column 4, tier 0.
                             .ColSpan = 2
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
-                        Case fldId.URIKAKE_NM2
+                        Case fldId.KIKAKU
                             .Retu = 4
                             .Dan = 0
 
@@ -379,7 +379,7 @@ Partial Public Class FRM_D11_001
                             .CellStyleNm = C_STYLENAME_TEXT
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
-                        Case fldId.URIAGE_CD        'Color
+                        Case fldId.SOUKO_CD
                             .Retu = 5
                             .Dan = 0
 
@@ -388,7 +388,7 @@ Partial Public Class FRM_D11_001
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
-                        Case fldId.URIAGE_NM1
+                        Case fldId.SOUKO_RM
                             .Retu = 5
                             .Dan = 1
 
@@ -398,7 +398,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.URIAGE_NM2
+                        Case fldId.LOT_NO
                             .Retu = 6
                             .Dan = 0
 
@@ -408,7 +408,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.SURYO            'Size
+                        Case fldId.LOT_RENBAN
                             .Retu = 6
                             .Dan = 1
 
@@ -418,7 +418,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0
 
-                        Case fldId.DATE_NOUHIN
+                        Case fldId.SELL_BY_YMD
                             .Retu = 7
                             .Dan = 1
 
@@ -428,7 +428,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.HIN_CD           'Unit cost
+                        Case fldId.G_TANKA_FL
                             .Retu = 8
                             .Dan = 0
 
@@ -440,7 +440,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = ""
 
 
-                        Case fldId.HIN_NM1          'Total cost(US$)
+                        Case fldId.TANKA_FL
                             .Retu = 8
                             .Dan = 1
 
@@ -451,7 +451,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = ""
 
 
-                        Case fldId.TANKA            'Total cost(JPY)
+                        Case fldId.IRI_SUR
                             .Retu = 9
                             .Dan = 0
 
@@ -462,7 +462,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.KIN              'Total Tanka(US$) FK04 2019/06/11 Modified
+                        Case fldId.CASE_SUR
                             .Retu = 9
                             .Dan = 1
 
@@ -472,7 +472,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.INVOICE          'Total Kingaku(US$) FK04 2019/06/11 Modified
+                        Case fldId.JUR
                             .Retu = 10
                             .Dan = 0
 
@@ -482,7 +482,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.JUCYU_NO
+                        Case fldId.JUR_TANI_NM
                             .Retu = 11
                             .Dan = 0
 
@@ -494,9 +494,9 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.JUCYU_GYO_NO 'Kansyo Paid Rate
-                            ' Layout comes from Retu and Dan, not from enum order. JUCYU_GYO_NO
-                            ' sits under INVOICE at column 10, while JUCYU_NO is at column 11.
+                        Case fldId.SUR
+                            ' Layout comes from Retu and Dan, not from enum order. SUR sits
+                            ' under JUR at column 10, while JUR_TANI_NM is at column 11.
                             ' Each (Retu, Dan) pair must belong to exactly one field.
                             .Retu = 10
                             .Dan = 1
@@ -505,7 +505,7 @@ Partial Public Class FRM_D11_001
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
-                        Case fldId.SIRIRE_NO
+                        Case fldId.TANI_NM
                             .Retu = 11
                             .Dan = 1
 
@@ -516,7 +516,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.GAIKA_TANKA      '2015/01/06
+                        Case fldId.GAI_TANKA
                             .Retu = 12
                             .Dan = 0
 
@@ -526,7 +526,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GAIKA_KIN        '2015/01/06
+                        Case fldId.GAI_KIN
                             .Retu = 12
                             .Dan = 1
 
@@ -536,7 +536,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GENKA_TANKA      '2015/01/06
+                        Case fldId.GENTANKA
                             .Retu = 13
                             .Dan = 0
 
@@ -546,7 +546,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GENKA_KIN        '2015/01/06
+                        Case fldId.GEN_ZEIOFF_MOTO
                             .Retu = 14
                             .Dan = 0
 
@@ -556,7 +556,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ARARI_TANKA   '2015/01/06
+                        Case fldId.TANKA
                             .Retu = 13
                             .Dan = 1
 
@@ -566,7 +566,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ARARI_KIN        '2015/01/06
+                        Case fldId.KIN
                             .Retu = 14
                             .Dan = 1
 
@@ -576,7 +576,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.SIIRESAKI_CD  '仕入先コード
+                        Case fldId.BIKOU
                             .Retu = 15
                             .Dan = 0
 
@@ -587,7 +587,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.SIIRESAKI_NM1 '仕入先名１
+                        Case fldId.BIKOU2
                             .Retu = 15
                             .Dan = 1
 
@@ -598,7 +598,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.SIIRESAKI_KBN  '仕入区分
+                        Case fldId.UGSF_FL
                             .Retu = 16
                             .Dan = 1
 
@@ -609,7 +609,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = True
 
-                        Case fldId.SIIRE_TENKAI_CHK
+                        Case fldId.CHECK_MK
                             .Retu = 17
                             .Dan = 0
 
@@ -620,7 +620,7 @@ Partial Public Class FRM_D11_001
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = True
 
-                        Case fldId.SIIRE_TENKAI_CD
+                        Case fldId.KAZEI_RM
                             .Retu = 17
                             .Dan = 1
 
@@ -630,7 +630,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.ARARI_KEI
+                        Case fldId.GEN_ZEIOFF_Haifugo
                             .Retu = 18
                             .Dan = 0
 
@@ -640,7 +640,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.GENKA_KEI
+                        Case fldId.HAIFU_KIN
                             .Retu = 18
                             .Dan = 1
 
@@ -663,7 +663,7 @@ Partial Public Class FRM_D11_001
                     'スプレッドの列数（最大値）をセット
                     If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
                         ' ColCnt_Dsp ends as the largest Retu + ColSpan over all displayed fields.
-                        ' For example, URIKAKE_NM1 at column 3 spanning 2 reaches 5. ColCnt_All is
+                        ' For example, HIN_NM1 at column 3 spanning 2 reaches 5. ColCnt_All is
                         ' kept equal to it here and only grows further in the hidden-field loop.
                         m_SpdInfo.ColCnt_Dsp = .Retu + .ColSpan
                         m_SpdInfo.ColCnt_All = .Retu + .ColSpan
@@ -684,7 +684,7 @@ Partial Public Class FRM_D11_001
             ' first and then tier 1. For example, with ColCnt_Dsp at 19, the first five land at
             ' (19,0), (19,1), (20,0), (20,1) and (21,0), and ColCnt_All ends at 22. Placement
             ' follows enum order, so reordering the enum moves these cells.
-            For p_Fld = fldId.CAP_SIIRE_TANKA To fldId.PROC_END - 1
+            For p_Fld = fldId.HIN_SYU_CD To fldId.Count_All - 1
                 p_DanPos += 1   '段位置をインクリメント
                 If p_DanPos > 1 Then
                     p_DanPos = 0
@@ -705,7 +705,7 @@ Partial Public Class FRM_D11_001
 
                     Select Case p_Fld
 
-                        Case fldId.CAP_SIIRE_IRISU_SURYO
+                        Case fldId.HIN_SYU_BNR
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -713,7 +713,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0
 
-                        Case fldId.CAP_SIIRE_DEN_ROW
+                        Case fldId.JCNTER
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -721,7 +721,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = -1
 
-                        Case fldId.CAP_SIIRE_DEN_ROW_EDA_NO
+                        Case fldId.JMEI_SEQ
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -729,7 +729,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0
 
-                        Case fldId.CAP_SIIRE_EDIT_FLAG
+                        Case fldId.MEI_SEQ
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -737,7 +737,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0
 
-                        Case fldId.CAP_SIIRE_JUTYU_NO
+                        Case fldId.JDATA_NO
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -745,7 +745,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.CAP_SIIRE_JUTYU_GYO_NO
+                        Case fldId.DENKU_CD
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -753,7 +753,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.CAP_SIIRE_SIRIRE_NO
+                        Case fldId.Sou_JIGYOU_CD
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -761,7 +761,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.CAP_SIIRE_ZEI_KBN
+                        Case fldId.ZEIRIT
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -769,7 +769,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0
 
-                        Case fldId.CAP_SIIRE_KIN_SYOHI_ZEI_RIT_KBN
+                        Case fldId.ZEIRIT_KBN
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -777,7 +777,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = FKDef.genmZeiRitKbn.Common
 
-                        Case fldId.CAP_SIIRE_KIN_SYOHI
+                        Case fldId.ZEI
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_KIN
@@ -785,7 +785,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_KIN_SYOHI_ZEINUKI
+                        Case fldId.ZEIOFF
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_KIN
@@ -793,21 +793,21 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_SYUKKA_FLAG
+                        Case fldId.SYUKKA_FL
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = FKDef.genmSyukkaFl.Mi
 
-                        Case fldId.CAP_SIIRE_DATA_SAKUSEI_KBN
+                        Case fldId.SyukkaCnt_Other
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0
 
-                        Case fldId.CAP_SIIRE_SURYO_KEI
+                        Case fldId.SyukkaSur_Other
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_SUR
@@ -815,7 +815,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_JURYO_KEI
+                        Case fldId.SyukkaJur_Other
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_JUR
@@ -823,7 +823,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_KINGAKU_KEI
+                        Case fldId.SyukkaKin_Other
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_KIN
@@ -831,7 +831,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_SURYO_KEI_ZEI
+                        Case fldId.JyuSur
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_SUR
@@ -839,7 +839,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_JURYO_KEI_ZEI
+                        Case fldId.JyuJur
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_JUR
@@ -847,7 +847,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_KINGAKU_KEI_ZEI
+                        Case fldId.JyuKin
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_KIN
@@ -855,7 +855,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_DENPYO_NO
+                        Case fldId.Hin_JIGYOU_CD
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -863,7 +863,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.CAP_SIIRE_LOT_FLAG
+                        Case fldId.Hin_LOT_FL
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -871,7 +871,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = FKDef.genmLotFl.Normal
 
-                        Case fldId.CAP_SIIRE_ARARI_RITU
+                        Case fldId.Hin_TANI_JUR
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_JUR
@@ -879,7 +879,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_ARARI_SURYO
+                        Case fldId.Hin_HIRI_SUR
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_SUR
@@ -887,7 +887,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_ZAIKO_YOHI
+                        Case fldId.Hin_ZAIKO_YOUHI
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -895,7 +895,7 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
 
-                        Case fldId.CAP_SIIRE_GENKA_HOU
+                        Case fldId.Hin_GENKA_HOU
 
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_INTEGER
@@ -903,40 +903,40 @@ Partial Public Class FRM_D11_001
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = FKDef.genmGenkaHou.StandardCost
 
-                        Case fldId.CAP_SIIRE_GAIKA_TANKA
+                        Case fldId.GenTnk_Standard
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TANKA
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
-                        Case fldId.CAP_SIIRE_GENKA_TANKA
+                        Case fldId.GenTnk_ZaikoTnk
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TANKA
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
-                        Case fldId.CAP_SIIRE_ARARI_TANKA
+                        Case fldId.GenTnk_Lot
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TANKA
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = 0D
 
-                        Case fldId.CAP_SIIRE_TANKA
+                        Case fldId.HIN_SYU_CD
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.CAP_SIIRE_KEY
+                        Case fldId.KAZEI_CD
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
 
                             '新規行挿入時のセルの値
                             .ValueAsNewRow = ""
 
-                        Case fldId.KBN_BIKOU    '区分備考
+                        Case fldId.LOT_IN_YMD    '区分備考
                             '表示項目属性（データ入力セル属性）
                             .CellStyleNm = C_STYLENAME_TEXT
 

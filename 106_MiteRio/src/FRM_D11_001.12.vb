@@ -104,11 +104,11 @@ Partial Public Class FRM_D11_001
     Private Sub ChangeVisible_cboDenkuList(ByVal PI_GenkakeFl As FKDef.genmGenKakeFl)
 
         ' Item i of the combo belongs to entry i of m_Denku, so the combo needs at least as many
-        ' items as m_Denku. Entries marked Mushiyou are always shown; others are shown only when
+        ' items as m_Denku. Entries marked None are always shown; others are shown only when
         ' they match the given flag.
         For i As Integer = 0 To m_Denku.Length - 1
             Select Case m_Denku(i).GENKAKE_FL
-                Case FKDef.genmGenKakeFl.Mushiyou, PI_GenkakeFl
+                Case FKDef.genmGenKakeFl.None, PI_GenkakeFl
                     cboEditor_Denku.Items(i).Visible = True
                 Case Else
                     cboEditor_Denku.Items(i).Visible = False
@@ -474,7 +474,7 @@ Partial Public Class FRM_D11_001
                     If HideControls_On_GaikokuFl(Me.m_Toksk.GAIKOKU_FL, strErrMsg) <> 0 Then Exit Sub
 
                     ' With Harai tax processing the cash option is hidden and disabled.
-                    If Me.m_Target.TAX_PROC_FL = FKDef.genmFkTaxProcFl.Harai Then
+                    If Me.m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                         With Me.radGenkakeFl_Cash
                             .Enabled = False
                             .Visible = False

@@ -19,7 +19,8 @@ Partial Public Class FRM_D11_001
             ' A negative row or column means there is no current cell.
             If m_curRow < 0 OrElse m_curCol < 0 Then Exit Sub
 
-            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, intColType)
+            Dim intFirstRow As Integer
+            SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, intColType, intFirstRow)
             bInpMode = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
             ' This is the first grid row of the record holding the current row. With DanSuu = 3

@@ -119,15 +119,15 @@ Partial Public Class FRM_D11_001
             End If
 
             With m_SpdInfo
-                w_Denku_Cd = SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.DENKU_CD)).Dan, .Fld(CInt(Col_Ids.DENKU_CD)).Retu)
+                w_Denku_Cd = SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.DENKU_CD)).Dan, .Fld(CInt(fldId.DENKU_CD)).Retu)
                 FK07.FK07_GetDenkuIdx(m_Denku, w_Denku_Cd)
 
-                ' w_Denku_Rm is taken from the TANI_TANKA_FL cell and is used only by the LOTNO
+                ' w_Denku_Rm is taken from the G_TANKA_FL cell and is used only by the LOT_NO
                 ' case.
-                w_Denku_Rm = SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.TANI_TANKA_FL)).Dan, .Fld(CInt(Col_Ids.TANI_TANKA_FL)).Retu)
+                w_Denku_Rm = SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.G_TANKA_FL)).Dan, .Fld(CInt(fldId.G_TANKA_FL)).Retu)
 
                 Select Case CellTextId
-                    Case Col_Ids.JLINE_NO
+                    Case fldId.JYU_NO
                         ' A line-number entry always counts as a change; JMEI_SEQ 0 clears the
                         ' line.
                         isSetValue = True
@@ -139,15 +139,15 @@ Partial Public Class FRM_D11_001
 
                         '↓画面のボタン状態を処理可能に変更するため追加(2014/09/02)
                         Application.DoEvents()
-                    Case Col_Ids.JYOUTAI
-                        ' The selected item's Tag goes into DENKU_CD. Its text goes to JYOUTAI
+                    Case fldId.DENKU_RM
+                        ' The selected item's Tag goes into DENKU_CD. Its text goes to DENKU_RM
                         ' only after the code cell was written, and KAZEI_RM works the same way.
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.DENKU_CD)).Dan, .Fld(CInt(Col_Ids.DENKU_CD)).Retu, w_StrHA, isSetValue)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.DENKU_CD)).Dan, .Fld(CInt(fldId.DENKU_CD)).Retu, w_StrHA, isSetValue)
                         If isSetValue Then
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.JYOUTAI)).Dan, .Fld(CInt(Col_Ids.JYOUTAI)).Retu, w_JMeisaiSeq, False)
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.DENKU_RM)).Dan, .Fld(CInt(fldId.DENKU_RM)).Retu, w_JMeisaiSeq, False)
                             SpdInput_On_Denku(wRow, True)
                         End If
-                    Case Col_Ids.HIN_CD
+                    Case fldId.HIN_CD
                         If wStrWork = "" Then
                             m_MeisaiInput_Hin.Initialize()
                         Else
@@ -170,7 +170,7 @@ Partial Public Class FRM_D11_001
                             End If
                         End If
 
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.HIN_CD)).Dan, .Fld(CInt(Col_Ids.HIN_CD)).Retu, wStrWork, isSetValue)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.HIN_CD)).Dan, .Fld(CInt(fldId.HIN_CD)).Retu, wStrWork, isSetValue)
 
                         If isSetValue Then
                             If wStrWork = "" Then
@@ -181,7 +181,7 @@ Partial Public Class FRM_D11_001
                             '↓画面のボタン状態を処理可能に変更するため追加(2014/09/02)
                             Application.DoEvents()
                         End If
-                    Case Col_Ids.SOUKO_CD
+                    Case fldId.SOUKO_CD
                         ' A lookup is made only when the cached warehouse code is blank, and it
                         ' reads txtEditorStr_Cd rather than wStrWork. A non-blank cached code is
                         ' written as it stands.
@@ -193,73 +193,72 @@ Partial Public Class FRM_D11_001
                                 .Souko_JIGYOU_CD = FK02.gusrFK02_Souko.JIGYOU_CD.Trim
                             End With
                         End If
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.SOUKO_CD)).Dan, .Fld(CInt(Col_Ids.SOUKO_CD)).Retu, m_MeisaiInput_Souko.SOUKO_CD, isSetValue)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.SOUKO_CD)).Dan, .Fld(CInt(fldId.SOUKO_CD)).Retu, m_MeisaiInput_Souko.SOUKO_CD, isSetValue)
                         If isSetValue Then
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.SOUKO_RM)).Dan, .Fld(CInt(Col_Ids.SOUKO_RM)).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.SOUKO_JIGYOU_CD)).Dan, .Fld(CInt(Col_Ids.SOUKO_JIGYOU_CD)).Retu, m_MeisaiInput_Souko.Souko_JIGYOU_CD, False)
-                            ' A new warehouse resets LOTNO through LOT_DEFAULT, so no lot data
-                            ' from the previous warehouse stays on the line.
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.LOTNO)).Dan, .Fld(CInt(Col_Ids.LOTNO)).Retu, "", False)
-                            SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(Col_Ids.HASU)).Dan, .Fld(CInt(Col_Ids.HASU)).Retu, 0, False)
-                            SpdComm.SetCellValue_Date(spd1_Main, wRow + .Fld(CInt(Col_Ids.HIDUKE)).Dan, .Fld(CInt(Col_Ids.HIDUKE)).Retu, "", False)
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.LOT_CD)).Dan, .Fld(CInt(Col_Ids.LOT_CD)).Retu, "", False)
-                            SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(Col_Ids.LOT_KEEP_KBN)).Dan, .Fld(CInt(Col_Ids.LOT_KEEP_KBN)).Retu, 0, False)
-                            SpdComm.SetCellValue_Boolean(spd1_Main, wRow + .Fld(CInt(Col_Ids.LOT_DEFAULT)).Dan, .Fld(CInt(Col_Ids.LOT_DEFAULT)).Retu, False, False)
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.SOUKO_RM)).Dan, .Fld(CInt(fldId.SOUKO_RM)).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.Sou_JIGYOU_CD)).Dan, .Fld(CInt(fldId.Sou_JIGYOU_CD)).Retu, m_MeisaiInput_Souko.Souko_JIGYOU_CD, False)
+                            ' A new warehouse resets the lot cells, so no lot data from the
+                            ' previous warehouse stays on the line.
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.LOT_NO)).Dan, .Fld(CInt(fldId.LOT_NO)).Retu, "", False)
+                            SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(fldId.LOT_RENBAN)).Dan, .Fld(CInt(fldId.LOT_RENBAN)).Retu, 0, False)
+                            SpdComm.SetCellValue_Date(spd1_Main, wRow + .Fld(CInt(fldId.SELL_BY_YMD)).Dan, .Fld(CInt(fldId.SELL_BY_YMD)).Retu, "", False)
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.LOT_IN_YMD)).Dan, .Fld(CInt(fldId.LOT_IN_YMD)).Retu, "", False)
+                            SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(fldId.GenTnk_Lot)).Dan, .Fld(CInt(fldId.GenTnk_Lot)).Retu, 0, False)
 
                             SpdInput_On_Souko(wRow, True)
                         End If
 
-                    Case Col_Ids.LOTNO
+                    Case fldId.LOT_NO
                         SpdInput_On_LotNo(wRow, w_Denku_Cd, w_Denku_Rm, wStrWork, isSetValue, True)
 
-                    Case Col_Ids.IRI_SUR, Col_Ids.CASE_SUR
+                    Case fldId.IRI_SUR, fldId.CASE_SUR
                         SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(CellTextId)).Dan, .Fld(CInt(CellTextId)).Retu, wNumWork, isSetValue)
 
                         If isSetValue Then
                             SpdInput_On_IriSur_CaseSur(wRow, True)
                         End If
-                    Case Col_Ids.TANI_TANKA_FL
+                    Case fldId.G_TANKA_FL
                         ' The product is looked up again from this line's HIN_CD cell, so
                         ' m_MeisaiInput_Hin matches the line being edited and not the last product
                         ' typed.
-                        FK02.FK02_Search_Hin(SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.HIN_CD)).Dan, .Fld(CInt(Col_Ids.HIN_CD)).Retu), False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+                        FK02.FK02_Search_Hin(SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.HIN_CD)).Dan, .Fld(CInt(fldId.HIN_CD)).Retu), False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
                         m_MeisaiInput_Hin = FK02.gusrFK02_Hin
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.TANI_TANKA_FL)).Dan, .Fld(CInt(Col_Ids.TANI_TANKA_FL)).Retu, wStrWork, isSetValue)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.G_TANKA_FL)).Dan, .Fld(CInt(fldId.G_TANKA_FL)).Retu, wStrWork, isSetValue)
                         If isSetValue Then
                             SpdInput_On_GTankaFl(wRow, m_MeisaiInput_Hin, True)
                         End If
-                    Case Col_Ids.TANKA_FL
-                        FK02.FK02_Search_Hin(SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.HIN_CD)).Dan, .Fld(CInt(Col_Ids.HIN_CD)).Retu), False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+                    Case fldId.TANKA_FL
+                        FK02.FK02_Search_Hin(SpdComm.GetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.HIN_CD)).Dan, .Fld(CInt(fldId.HIN_CD)).Retu), False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
                         m_MeisaiInput_Hin = FK02.gusrFK02_Hin
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.TANKA_FL)).Dan, .Fld(CInt(Col_Ids.TANKA_FL)).Retu, wStrWork, isSetValue)
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.TANKA_FL)).Dan, .Fld(CInt(fldId.TANKA_FL)).Retu, wStrWork, isSetValue)
                         If isSetValue Then
                             SpdInput_On_TankaFl(wRow, m_MeisaiInput_Hin, True, True)
                         End If
-                    Case Col_Ids.JUNUM
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.JUNUM)).Dan, .Fld(CInt(Col_Ids.JUNUM)).Retu, wNumWork, isSetValue)
+                    Case fldId.JUR
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.JUR)).Dan, .Fld(CInt(fldId.JUR)).Retu, wNumWork, isSetValue)
                         If isSetValue Then SpdInput_On_Jur(wRow, True)
-                    Case Col_Ids.SUR
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.SUR)).Dan, .Fld(CInt(Col_Ids.SUR)).Retu, wNumWork, isSetValue)
+                    Case fldId.SUR
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.SUR)).Dan, .Fld(CInt(fldId.SUR)).Retu, wNumWork, isSetValue)
                         If isSetValue Then SpdInput_On_Sur(wRow, True)
-                    Case Col_Ids.GENKA_TANI
+                    Case fldId.TANI_NM
                         ' Cut with Com06_StrCut to 4, the same call the delivery notes use for 20
                         ' bytes. No recalculation follows this write.
                         wStrWork = Com06.Com06_StrCut(wStrWork, 4, "L", False).Trim
                         SpdComm.SetCellValue_String _
-                            (spd1_Main, wRow + .Fld(CInt(Col_Ids.GENKA_TANI)).Dan, .Fld(CInt(Col_Ids.GENKA_TANI)).Retu, wStrWork, isSetValue)
+                            (spd1_Main, wRow + .Fld(CInt(fldId.TANI_NM)).Dan, .Fld(CInt(fldId.TANI_NM)).Retu, wStrWork, isSetValue)
 
-                    Case Col_Ids.GENTANKA
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.GENTANKA)).Dan, .Fld(CInt(Col_Ids.GENTANKA)).Retu, wNumWork, isSetValue)
+                    Case fldId.GENTANKA
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.GENTANKA)).Dan, .Fld(CInt(fldId.GENTANKA)).Retu, wNumWork, isSetValue)
                         If isSetValue Then SpdInput_On_GenTanka(wRow, True)
-                    Case Col_Ids.GKEI
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.GKEI)).Dan, .Fld(CInt(Col_Ids.GKEI)).Retu, wNumWork, isSetValue)
+                    Case fldId.GEN_ZEIOFF_MOTO
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.GEN_ZEIOFF_MOTO)).Dan, .Fld(CInt(fldId.GEN_ZEIOFF_MOTO)).Retu, wNumWork, isSetValue)
                         If isSetValue Then SpdInput_On_Genka(wRow, True)
-                    Case Col_Ids.TANKA
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.TANKA)).Dan, .Fld(CInt(Col_Ids.TANKA)).Retu, wNumWork, isSetValue)
+                    Case fldId.TANKA
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.TANKA)).Dan, .Fld(CInt(fldId.TANKA)).Retu, wNumWork, isSetValue)
                         If isSetValue Then SpdInput_On_Tanka(wRow, True)
 
-                    Case Col_Ids.KIN
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.KIN)).Dan, .Fld(CInt(Col_Ids.KIN)).Retu, wNumWork, isSetValue)
+                    Case fldId.KIN
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.KIN)).Dan, .Fld(CInt(fldId.KIN)).Retu, wNumWork, isSetValue)
                         If isSetValue Then
                             ' When DEN_NO is 999999999, the total label is summed here instead of
                             ' through SpdInput_On_Kin.
@@ -271,7 +270,7 @@ Partial Public Class FRM_D11_001
                                 ' total, so locked lines are not counted.
                                 Do While RowIdx <= spd1_Main.RowCount - m_SpdInfo.DanSuu
                                     Dim wKingaku As Decimal = 0
-                                    With m_SpdInfo.Fld(CInt(Col_Ids.KIN))
+                                    With m_SpdInfo.Fld(CInt(fldId.KIN))
                                         If SpdComm.GetCellState_Editable(spd1_Main, RowIdx + .Dan, .Retu) Then
                                             wKingaku = SpdComm.GetCellValue_Decimal(spd1_Main, RowIdx + .Dan, .Retu)
                                             wGokeiKin += wKingaku
@@ -285,23 +284,23 @@ Partial Public Class FRM_D11_001
                             End If
                         End If
 
-                    Case Col_Ids.KIN_GAI
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.KIN_GAI)).Dan, .Fld(CInt(Col_Ids.KIN_GAI)).Retu, wNumWork, isSetValue)
+                    Case fldId.GAI_TANKA
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.GAI_TANKA)).Dan, .Fld(CInt(fldId.GAI_TANKA)).Retu, wNumWork, isSetValue)
                         If isSetValue Then SpdInput_On_GaiTanka(wRow, True)
-                    Case Col_Ids.TANKA_GAI
-                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(Col_Ids.TANKA_GAI)).Dan, .Fld(CInt(Col_Ids.TANKA_GAI)).Retu, wNumWork, isSetValue)
+                    Case fldId.GAI_KIN
+                        SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(CInt(fldId.GAI_KIN)).Dan, .Fld(CInt(fldId.GAI_KIN)).Retu, wNumWork, isSetValue)
                         If isSetValue Then SpdInput_On_GaiKin(wRow, True)
 
-                    Case Col_Ids.KAZEI_RM
-                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.KAZEI)).Dan, .Fld(CInt(Col_Ids.KAZEI)).Retu, w_StrHA, isSetValue)
+                    Case fldId.KAZEI_RM
+                        SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.KAZEI_CD)).Dan, .Fld(CInt(fldId.KAZEI_CD)).Retu, w_StrHA, isSetValue)
                         If isSetValue Then
-                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(Col_Ids.KAZEI_RM)).Dan, .Fld(CInt(Col_Ids.KAZEI_RM)).Retu, w_JMeisaiSeq, False)
+                            SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(fldId.KAZEI_RM)).Dan, .Fld(CInt(fldId.KAZEI_RM)).Retu, w_JMeisaiSeq, False)
                             SpdInput_On_Kazei(wRow, True)
                         End If
 
-                    Case Col_Ids.JAN_CD, Col_Ids.HIN_RM
+                    Case fldId.HIN_NM1, fldId.KIKAKU
                         SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(CInt(CellTextId)).Dan, .Fld(CInt(CellTextId)).Retu, wStrWork, isSetValue)
-                    Case Col_Ids.DELIVERY1
+                    Case fldId.BIKOU
                         Dim Delivery1 As String = ""
                         Dim Delivery2 As String = ""
                         If wStrWork <> "" Then
@@ -315,15 +314,15 @@ Partial Public Class FRM_D11_001
                                 lst.Add(item)
                             Next
 
-                            ' With a single line, DELIVERY2 keeps its old value.
+                            ' With a single line, BIKOU2 keeps its old value.
                             If lst.Count - 1 = 0 Then
                                 '行が一つの場合
                                 '文字数を２０Byte単位で切断し、１行目(非課税)に格納する	2013/10/30
                                 Delivery1 = Com06.Com06_StrCut(lst(0).Trim, 20, "L", False).Trim
                                 SpdComm.SetCellValue_String _
-                                    (spd1_Main, wRow + .Fld(CInt(Col_Ids.DELIVERY1)).Dan, .Fld(CInt(Col_Ids.DELIVERY1)).Retu, Delivery1, isSetValue)
+                                    (spd1_Main, wRow + .Fld(CInt(fldId.BIKOU)).Dan, .Fld(CInt(fldId.BIKOU)).Retu, Delivery1, isSetValue)
                             Else
-                                ' The first part goes to DELIVERY1 and the second to DELIVERY2,
+                                ' The first part goes to BIKOU and the second to BIKOU2,
                                 ' each trimmed and cut to 20 bytes. A third part and any after it
                                 ' are dropped.
                                 For index As Integer = 0 To (lst.Count - 1)
@@ -333,13 +332,13 @@ Partial Public Class FRM_D11_001
                                             '文字数を２０Byte単位で切断し、１行目(非課税)に格納する		2013/10/30
                                             Delivery1 = Com06.Com06_StrCut(lst(index).Trim, 20, "L", False).Trim
                                             SpdComm.SetCellValue_String _
-                                                (spd1_Main, wRow + .Fld(CInt(Col_Ids.DELIVERY1)).Dan, .Fld(CInt(Col_Ids.DELIVERY1)).Retu, Delivery1, isSetValue)
+                                                (spd1_Main, wRow + .Fld(CInt(fldId.BIKOU)).Dan, .Fld(CInt(fldId.BIKOU)).Retu, Delivery1, isSetValue)
                                         Case 1
 
                                             '文字数を２０Byte単位で切断し、２行目(課税用)に格納する		2013/10/30
                                             Delivery2 = Com06.Com06_StrCut(lst(index).Trim, 20, "L", False).Trim
                                             SpdComm.SetCellValue_String _
-                                                (spd1_Main, wRow + .Fld(CInt(Col_Ids.DELIVERY2)).Dan, .Fld(CInt(Col_Ids.DELIVERY2)).Retu, Delivery2, isSetValue)
+                                                (spd1_Main, wRow + .Fld(CInt(fldId.BIKOU2)).Dan, .Fld(CInt(fldId.BIKOU2)).Retu, Delivery2, isSetValue)
                                         Case Else
                                             Exit For
                                     End Select
@@ -348,16 +347,16 @@ Partial Public Class FRM_D11_001
                         Else
                             '値をクリア
                             Delivery1 = ""
-                            ' An empty note clears only DELIVERY1; DELIVERY2 is left as it was.
+                            ' An empty note clears only BIKOU; BIKOU2 is left as it was.
                             SpdComm.SetCellValue_String _
-                                (spd1_Main, wRow + .Fld(CInt(Col_Ids.DELIVERY1)).Dan, .Fld(CInt(Col_Ids.DELIVERY1)).Retu, Delivery1, isSetValue)
+                                (spd1_Main, wRow + .Fld(CInt(fldId.BIKOU)).Dan, .Fld(CInt(fldId.BIKOU)).Retu, Delivery1, isSetValue)
                         End If
 
-                    Case Col_Ids.DELIVERY2
+                    Case fldId.BIKOU2
                         '文字数を２０Byte単位で切断し、２行目(課税用)に格納する	2013/10/30
                         wStrWork = Com06.Com06_StrCut(wStrWork, 20, "L", False).Trim
                         SpdComm.SetCellValue_String _
-                            (spd1_Main, wRow + .Fld(CInt(Col_Ids.DELIVERY2)).Dan, .Fld(CInt(Col_Ids.DELIVERY2)).Retu, wStrWork, isSetValue)
+                            (spd1_Main, wRow + .Fld(CInt(fldId.BIKOU2)).Dan, .Fld(CInt(fldId.BIKOU2)).Retu, wStrWork, isSetValue)
                     ' An id with no case writes nothing and is reported through Finally.
                     Case Else
                         RtnMsg = "カレントセルに該当するスプレッド項目Idxがありません。(CellUpdateFromEditor関数)" & vbCrLf _
@@ -411,8 +410,8 @@ Partial Public Class FRM_D11_001
                 ' 10-11 are skipped.
                 For wRow = 0 To (wLastRow - .DanSuu + 1) Step .DanSuu
                     If wRow <> PI_JogaiFirstRow Then
-                        wJDataNo = SpdComm.GetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(Col_Ids.JDATA_NO)).Dan, .Fld(CInt(Col_Ids.JDATA_NO)).Retu)
-                        wJMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(Col_Ids.JMEI_SEQ)).Dan, .Fld(CInt(Col_Ids.JMEI_SEQ)).Retu)
+                        wJDataNo = SpdComm.GetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(fldId.JDATA_NO)).Dan, .Fld(CInt(fldId.JDATA_NO)).Retu)
+                        wJMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, wRow + .Fld(CInt(fldId.JMEI_SEQ)).Dan, .Fld(CInt(fldId.JMEI_SEQ)).Retu)
                         If (wJDataNo = PI_JDataNo) And (wJMeiSeq = PI_JMeiSeq) Then
                             RtnSts = 0
                             Return RtnSts

@@ -85,10 +85,10 @@ Partial Public Class FRM_D11_001
                             '原価方法が[先入先出][総平均]の場合
                             '原価方法が[個別]の場合
                             If WW_GenkaHou = FKDef.genmGenkaHou.LastSir OrElse _
-                                WW_GenkaHou >= FKDef.genmGenkaHou.Sentyo AndAlso WW_GenkaHou <= FKDef.genmGenkaHou.Kobetu Then
+                                WW_GenkaHou >= FKDef.genmGenkaHou.SoukoMovingAvg AndAlso WW_GenkaHou <= FKDef.genmGenkaHou.Lot Then
 
                                 ' AndAlso binds tighter than OrElse, so this branch covers the
-                                ' last-purchase method or any method from Sentyo through Kobetu.
+                                ' last-purchase method or any method from SoukoMovingAvg through Lot.
                                 WW_Genka = GetCellValue_Decimal(spd1_Main, WW_Row + .Fld(22).Dan, .Fld(22).Retu)
 
                             ElseIf WW_GenkaHou = FKDef.genmGenkaHou.Lot Then

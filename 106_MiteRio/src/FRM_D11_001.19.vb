@@ -252,7 +252,7 @@ Partial Public Class FRM_D11_001
                         Select Case OL.DENKU_CD
                             Case "510", "520", "530", "511", "521", "531"
                                 Select Case OL.Hin_GENKA_HOU
-                                    Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.SoukoMovingAvg, FKDef.genmGenkaHou.ZaikoMovingAvg
+                                    Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.SoukoMovingAvg, FKDef.genmGenkaHou.MonthAvg
                                         ' When URI_USE_JYUGENKA is Ari, the order's cost is used
                                         ' whatever the costing method is.
                                         If FK01.gunyURI_USE_JYUGENKA = FKDef.genmKyokaKbn.Ari Then

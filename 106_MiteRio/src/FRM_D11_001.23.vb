@@ -61,7 +61,7 @@ Partial Public Class FRM_D11_001
             ' are added back so the grid lines can be subtracted again without counting them
             ' twice. Example: a lot holds 10 after a stored sale of 3, so adding back gives 13. If
             ' the grid now says 5, the lot ends at 8.
-            If m_Mode = MyMode.Update_2 OrElse m_Mode = MyMode.Delete_2 Then
+            If m_Mode = MyMode.Edit_2 OrElse m_Mode = MyMode.Delete_2 Then
                 With m_UriOld
                     '受注【変更前】データ
                     For r_CntRow As Integer = 0 To .Bd.Count - 1
@@ -117,7 +117,7 @@ Partial Public Class FRM_D11_001
                             ' sale's quantities stay added back. Their order numbers are still
                             ' collected below.
                             Select Case m_Mode
-                                Case MyMode.Add_2, MyMode.Update_2
+                                Case MyMode.Add_2, MyMode.Edit_2
                                     'レコード既に存在する場合
                                     Dim r_RowNo As Integer = -1
                                     For r_CntRow As Integer = 0 To PO_LotLst.Count - 1

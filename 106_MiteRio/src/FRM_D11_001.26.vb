@@ -40,102 +40,102 @@ Partial Public Class FRM_D11_001
                     ' Only the first sheet row of the line gets the line number in its header.
                     spd1_Main.RowHeader.Cells(intRowIdx, 0).Value = .LINE_NO
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minLINE_NO)
+                    seNo = m_SpdInfo.Fld(fldId.DelChk)
                     ' The line number is shown in the row header; this cell is a check box, and
                     ' every loaded line starts unchecked.
                     SetCellValue_Boolean(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, False, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minJDATA_NO)
+                    seNo = m_SpdInfo.Fld(fldId.JDATA_NO)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JDATA_NO, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minJYU_NO)
+                    seNo = m_SpdInfo.Fld(fldId.JYU_NO)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JYU_NO, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minCNTER_Jyu)
+                    seNo = m_SpdInfo.Fld(fldId.JCNTER)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .CNTER_Jyu, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minJMEI_SEQ)
+                    seNo = m_SpdInfo.Fld(fldId.JMEI_SEQ)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JMEI_SEQ, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minJLINE_NO)
+                    seNo = m_SpdInfo.Fld(fldId.JLINE_NO)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JLINE_NO, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minDENKU_CD)
+                    seNo = m_SpdInfo.Fld(fldId.DENKU_CD)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .DENKU_CD, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minDENKU_RM)
+                    seNo = m_SpdInfo.Fld(fldId.DENKU_RM)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .DENKU_RM, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHIN_CD)
+                    seNo = m_SpdInfo.Fld(fldId.HIN_CD)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .HIN_CD, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minSYUKKA_FL)
+                    seNo = m_SpdInfo.Fld(fldId.SYUKKA_FL)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SYUKKA_FL, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minHIN_NM1)
+                    seNo = m_SpdInfo.Fld(fldId.HIN_NM1)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .HIN_NM1, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minKIKAKU)
+                    seNo = m_SpdInfo.Fld(fldId.KIKAKU)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .KIKAKU, False)
 
                     ' The warehouse cells are filled only when warehouses are in use. Otherwise
                     ' they keep whatever SpdAddNewRow put there.
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                        seNo = m_SpdInfo.Fld(eColIdx.minSOUKO_CD)
+                        seNo = m_SpdInfo.Fld(fldId.SOUKO_CD)
                         SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SOUKO_CD, False)
-                        seNo = m_SpdInfo.Fld(eColIdx.minSOUKO_RM)
+                        seNo = m_SpdInfo.Fld(fldId.SOUKO_RM)
                         SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SOUKO_RM, False)
-                        seNo = m_SpdInfo.Fld(eColIdx.minSou_JIGYOU_CD)
+                        seNo = m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD)
                         SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Sou_JIGYOU_CD, False)
                     End If
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minLOT_NO)
+                    seNo = m_SpdInfo.Fld(fldId.LOT_NO)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .LOT_NO, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minLOT_RENBAN)
+                    seNo = m_SpdInfo.Fld(fldId.LOT_RENBAN)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .LOT_RENBAN, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minSELL_BY_YMD)
+                    seNo = m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                     SetCellValue_Date(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SELL_BY_YMD, False)
 
                     '入庫日(LOT_IN_YMD)の設定
-                    seNo = m_SpdInfo.Fld(eColIdx.minLOT_IN_YMD)
+                    seNo = m_SpdInfo.Fld(fldId.LOT_IN_YMD)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .LOT_IN_YMD, False)
 
                     ' The same applies here: the per-case quantity and case count are set only
                     ' when that setting is Ari.
                     If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
-                        seNo = m_SpdInfo.Fld(eColIdx.minIRI_SUR)
+                        seNo = m_SpdInfo.Fld(fldId.IRI_SUR)
                         SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .IRI_SUR, False)
-                        seNo = m_SpdInfo.Fld(eColIdx.minCASE_SUR)
+                        seNo = m_SpdInfo.Fld(fldId.CASE_SUR)
                         SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .CASE_SUR, False)
                     End If
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minG_TANKA_FL)
+                    seNo = m_SpdInfo.Fld(fldId.G_TANKA_FL)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .G_TANKA_FL, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minTANKA_FL)
+                    seNo = m_SpdInfo.Fld(fldId.TANKA_FL)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .TANKA_FL, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minJUR)
+                    seNo = m_SpdInfo.Fld(fldId.JUR)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JUR, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHin_JUR_TANI_NM)
+                    seNo = m_SpdInfo.Fld(fldId.JUR_TANI_NM)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Hin_JUR_TANI_NM, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minSUR)
+                    seNo = m_SpdInfo.Fld(fldId.SUR)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SUR, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minSyukkaCnt_Other)
+                    seNo = m_SpdInfo.Fld(fldId.SyukkaCnt_Other)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SyukkaCnt_Other, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minSyukkaSur_Other)
+                    seNo = m_SpdInfo.Fld(fldId.SyukkaSur_Other)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SyukkaSur_Other, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minSyukkaJur_Other)
+                    seNo = m_SpdInfo.Fld(fldId.SyukkaJur_Other)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SyukkaJur_Other, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minSyukkaKin_Other)
+                    seNo = m_SpdInfo.Fld(fldId.SyukkaKin_Other)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .SyukkaKin_Other, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minJyuSur)
+                    seNo = m_SpdInfo.Fld(fldId.JyuSur)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JyuSur, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minJyuJur)
+                    seNo = m_SpdInfo.Fld(fldId.JyuJur)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JyuJur, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minJyuKin)
+                    seNo = m_SpdInfo.Fld(fldId.JyuKin)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .JyuKin, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minTANI_NM)
+                    seNo = m_SpdInfo.Fld(fldId.TANI_NM)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .TANI_NM, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minGENTANKA)
+                    seNo = m_SpdInfo.Fld(fldId.GENTANKA)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GENTANKA, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minGEN_ZEIOFF_MOTO)
+                    seNo = m_SpdInfo.Fld(fldId.GEN_ZEIOFF_MOTO)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GEN_ZEIOFF_MOTO, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minTANKA)
+                    seNo = m_SpdInfo.Fld(fldId.TANKA)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .TANKA, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minKIN)
+                    seNo = m_SpdInfo.Fld(fldId.KIN)
                     ' A slip numbered 999999999 is handled differently in three places: the amount
                     ' column shows IKKATUZEI instead of KIN, the tax column shows 0, and the
                     ' line_no cell stays locked. Change all three together.
@@ -145,77 +145,77 @@ Partial Public Class FRM_D11_001
                         SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .KIN, False)
                     End If
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minGAI_TANKA)
+                    seNo = m_SpdInfo.Fld(fldId.GAI_TANKA)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GAI_TANKA, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minGAI_KIN)
+                    seNo = m_SpdInfo.Fld(fldId.GAI_KIN)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GAI_KIN, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minBIKOU)
+                    seNo = m_SpdInfo.Fld(fldId.BIKOU)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .BIKOU, False)
                     '明細備考2
-                    seNo = m_SpdInfo.Fld(eColIdx.minBIKOU2)
+                    seNo = m_SpdInfo.Fld(fldId.BIKOU2)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .BIKOU2, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minCHECK_MK)                   'CHECK_MK
+                    seNo = m_SpdInfo.Fld(fldId.CHECK_MK)                   'CHECK_MK
                     ' Any nonzero value shows as checked. Only zero shows as unchecked.
                     SetCellValue_Boolean(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, (.CHECK_MK <> 0), False)
                     'User Good採用フラグ
-                    seNo = m_SpdInfo.Fld(eColIdx.minUGSF_FL)                'UGSF_FL
+                    seNo = m_SpdInfo.Fld(fldId.UGSF_FL)                'UGSF_FL
                     SetCellValue_Boolean(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, (.UGSF_FL <> 0), False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minKAZEI_CD)
+                    seNo = m_SpdInfo.Fld(fldId.KAZEI_CD)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .KAZEI_CD, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minKAZEI_RM)
+                    seNo = m_SpdInfo.Fld(fldId.KAZEI_RM)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .KAZEI_RM, False)
                     'インボイス対応のため、課税/非課税の区分の設定を変更
-                    seNo = m_SpdInfo.Fld(eColIdx.minGEN_Zei_KIN)
+                    seNo = m_SpdInfo.Fld(fldId.GEN_ZEIOFF_Haifugo)
                     ' This shows the pre-tax base plus the allotted amount. For example,
                     ' GEN_ZEIOFF_MOTO 1000 and HAIFU_KIN 80 show 1080.
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GEN_ZEIOFF_MOTO + .HAIFU_KIN, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHAIFU_KIN)
+                    seNo = m_SpdInfo.Fld(fldId.HAIFU_KIN)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .HAIFU_KIN, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minMEI_SEQ)
+                    seNo = m_SpdInfo.Fld(fldId.MEI_SEQ)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .MEI_SEQ, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minZEIRIT)
+                    seNo = m_SpdInfo.Fld(fldId.ZEIRIT)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .ZEIRIT, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minZEIOFF)
+                    seNo = m_SpdInfo.Fld(fldId.ZEIOFF)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .ZEIOFF, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minZEI)
+                    seNo = m_SpdInfo.Fld(fldId.ZEI)
                     If m_UriNew.DEN_NO = 999999999 Then
                         SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, 0, False)
                     Else
                         SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .ZEI, False)
                     End If
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minHIN_SYU_CD)     '商品種別コード
+                    seNo = m_SpdInfo.Fld(fldId.HIN_SYU_CD)     '商品種別コード
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .HIN_SYU_CD, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHIN_SYU_BNR)    '商品種別分類
+                    seNo = m_SpdInfo.Fld(fldId.HIN_SYU_BNR)    '商品種別分類
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .HIN_SYU_BNR, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHin_JIGYOU_CD)
+                    seNo = m_SpdInfo.Fld(fldId.Hin_JIGYOU_CD)
                     SetCellValue_String(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Hin_JIGYOU_CD, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHin_LOT_FL)
+                    seNo = m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Hin_LOT_FL, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minHin_TANI_JUR)
+                    seNo = m_SpdInfo.Fld(fldId.Hin_TANI_JUR)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Hin_TANI_JUR, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHin_HIRI_SUR)
+                    seNo = m_SpdInfo.Fld(fldId.Hin_HIRI_SUR)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Hin_HIRI_SUR, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minHin_ZAIKO_YOUHI)
+                    seNo = m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Hin_ZAIKO_YOUHI, False)
-                    seNo = m_SpdInfo.Fld(eColIdx.minHin_GENKA_HOU)
+                    seNo = m_SpdInfo.Fld(fldId.Hin_GENKA_HOU)
                     SetCellValue_Integer(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .Hin_GENKA_HOU, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minGenTnk_Standard)
+                    seNo = m_SpdInfo.Fld(fldId.GenTnk_Standard)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GenTnk_Standard, False)
 
-                    seNo = m_SpdInfo.Fld(eColIdx.minGenTnk_ZaikoTnk)
+                    seNo = m_SpdInfo.Fld(fldId.GenTnk_ZaikoTnk)
                     SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GenTnk_ZaikoTnk, False)
 
                     ' The lot cost column is filled from GENTANKA only for lot-costed items. For
                     ' other items it is left as the new row had it.
                     If .Hin_GENKA_HOU = genmGenkaHou.Lot Then
 
-                        seNo = m_SpdInfo.Fld(eColIdx.minGenTnk_Lot)
+                        seNo = m_SpdInfo.Fld(fldId.GenTnk_Lot)
                         SetCellValue_Decimal(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, .GENTANKA, False)                   'D972単価（売上時）
 
                     End If
@@ -224,11 +224,11 @@ Partial Public Class FRM_D11_001
                     ' number other than 999999999. Locked and the editable state are set together
                     ' so the cell's behaviour and its look agree.
                     If m_GamenKyoka.RowDel AndAlso m_UriNew.DEN_NO <> 999999999 Then
-                        seNo = m_SpdInfo.Fld(eColIdx.minline_no)
+                        seNo = m_SpdInfo.Fld(fldId.DelChk)
                         spd1_Main.Cells(intRowIdx + seNo.Dan, seNo.Retu).Locked = False
                         SetCellState_Editable(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, True)
                     Else
-                        seNo = m_SpdInfo.Fld(eColIdx.minline_no)
+                        seNo = m_SpdInfo.Fld(fldId.DelChk)
                         spd1_Main.Cells(intRowIdx + seNo.Dan, seNo.Retu).Locked = True
                         SetCellState_Editable(spd1_Main, intRowIdx + seNo.Dan, seNo.Retu, False)
                     End If

@@ -31,25 +31,25 @@ Partial Public Class FRM_D11_001
             Const FUNCTION_NAME As String = "SpdInput_On_DelChk"
 
             With m_SpdInfo
-                If SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(COL_DEL_FL).Dan, .Fld(COL_DEL_FL).Retu) = True Then
+                If SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                     ' When ticked, every column right of the delete checkbox is locked on all rows
                     ' of the record. This leaves only the checkbox editable, so the tick can be
                     ' undone.
                     For row = PI_FirstRow To PI_FirstRow + .DanSuu - 1
-                        For iCol As Integer = .Fld(COL_DEL_FL).Retu + 1 To .ColCnt_Dsp - 1
+                        For iCol As Integer = .Fld(fldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
                             SpdComm.SetCellState_Editable(spd1_Main, row, iCol, False)
                         Next
                     Next
                     ' Fields 29 and 28 are locked directly, apart from the column loop above.
                     spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(29).Dan, m_SpdInfo.Fld(29).Retu).Locked = True '外貨単価ロック
                     spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(28).Dan, m_SpdInfo.Fld(28).Retu).Locked = True '外貨金額ロック
-                    spd1_Main.Cells(PI_FirstRow, .Fld(COL_DEL_FL).Retu + 1,
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1,
                                     PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = spdDeathRowBackColor
                 Else
                     ' The range is painted with the locked colour first, and
                     ' SpdSetCellState_OneLine then re-applies the row's cell states. Reversing
                     ' these two steps would leave the colour set here as the final one.
-                    spd1_Main.Cells(PI_FirstRow, .Fld(COL_DEL_FL).Retu + 1,
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1,
                                     PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = lockedBackColor
                     SpdSetCellState_OneLine(PI_FirstRow)
                 End If
@@ -89,18 +89,17 @@ Partial Public Class FRM_D11_001
 
                 ' CType throws if the cell is not a CurrencyCellType. The exception is caught
                 ' below and shown as a message.
-                CType(spd1_Main.Cells(PI_RowPos + .Fld(COL_E_UPD_TNK).Dan, .Fld(COL_E_UPD_TNK).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_TANKA_KETA '外貨単価小数点桁数
+                CType(spd1_Main.Cells(PI_RowPos + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_TANKA_KETA '外貨単価小数点桁数
 
-                CType(spd1_Main.Cells(PI_RowPos + .Fld(COL_E_UPD_KIN).Dan, .Fld(COL_E_UPD_KIN).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_KIN_KETA   '外貨金額小数点桁数
+                CType(spd1_Main.Cells(PI_RowPos + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_KIN_KETA   '外貨金額小数点桁数
 
                 '伝区、摘要セット
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(COL_BUNTYU_CD).Dan, .Fld(COL_BUNTYU_CD).Retu, m_Denku(m_nInitDenkuIdx).DENKU_CD, False)
-                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(COL_TEKIYO_NM).Dan, .Fld(COL_TEKIYO_NM).Retu, m_Denku(m_nInitDenkuIdx).DENKU_RM, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, m_Denku(m_nInitDenkuIdx).DENKU_CD, False)
+                SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_Denku(m_nInitDenkuIdx).DENKU_RM, False)
 
-                If m_Target.JDATA_NO <> FK_JDATA_NO.URIAGE_KEIJO Then
-                    '計上以外の場合
-                    '科目コード
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(COL_KAMOKU_CD).Dan, .Fld(COL_KAMOKU_CD).Retu, True)
+                If m_Target.JDATA_NO <> 0 Then
+                    '受注No
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, True)
                 End If
 
 
@@ -110,13 +109,13 @@ Partial Public Class FRM_D11_001
                 If (m_GamenKyoka.RowDel = True) AndAlso (PI_RowPos < (spd1_Main.RowCount - .DanSuu)) Then
                     '削除可（フッタ以外）
 
-                    spd1_Main.Cells(PI_RowPos + .Fld(COL_DEL_FL).Dan, .Fld(COL_DEL_FL).Retu).Locked = False
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(COL_DEL_FL).Dan, .Fld(COL_DEL_FL).Retu, True)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
 
                 Else
                     '削除不可（フッタ）
-                    spd1_Main.Cells(PI_RowPos + .Fld(COL_DEL_FL).Dan, .Fld(COL_DEL_FL).Retu).Locked = True
-                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(COL_DEL_FL).Dan, .Fld(COL_DEL_FL).Retu, False)
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                    SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
                 End If
 
             End With

@@ -35,7 +35,7 @@ Partial Public Class FRM_D11_001
         Try
             With m_SpdInfo
                 ' The tax rate comes from the line's tax code and the tax base date. It is written
-                ' to eFld_KAZEI_ZEIRITU further down.
+                ' to fldId.ZEIRIT further down.
                 IDKazeiZeiritu = FK14_GetZeirit(m_KazeiAll, _
                                         PI_MeiJLineNoInput.KAZEI_CD, _
                                         m_KjnDate.TaxKjnYmd)
@@ -102,47 +102,47 @@ Partial Public Class FRM_D11_001
                     Exit Sub
                 End If
 
-                With .Fld(eFld_JLINESEQ) ' SEQ
+                With .Fld(fldId.DelChk) ' SEQ
                     ' The delete check starts cleared. Whether it can be edited is set after all
                     ' values are written.
                     SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                 End With
-                With .Fld(eFld_DATA_NO) '伝票内連番
+                With .Fld(fldId.JDATA_NO) '伝票内連番
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hd_JDATA_NO)
                 End With
-                With .Fld(eFld_JYU_NO) 'Hd_JYU_NO
+                With .Fld(fldId.JYU_NO) 'Hd_JYU_NO
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hd_JYU_NO)
                 End With
-                With .Fld(eFld_CNTER) 'Hd_CNTER
+                With .Fld(fldId.JCNTER) 'Hd_CNTER
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hd_CNTER)
                 End With
-                With .Fld(eFld_JMEI_SEQ) 'JMEI_SEQ
+                With .Fld(fldId.JMEI_SEQ) 'JMEI_SEQ
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.JMEI_SEQ)
                 End With
-                With .Fld(eFld_LINE_NO) '行No
+                With .Fld(fldId.JLINE_NO) '行No
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.LINE_NO)
                 End With
 
-                With .Fld(eFld_DENKU_CD) '伝区コード
+                With .Fld(fldId.DENKU_CD) '伝区コード
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, strDenkuCd)
                 End With
-                With .Fld(eFld_DENKU_RM) '伝区略称
+                With .Fld(fldId.DENKU_RM) '伝区略称
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, m_DenkuUriAll(IntBunruiIdx).DENKU_RM)
                 End With
 
-                With .Fld(eFld_HIN_CD) '品目コード
+                With .Fld(fldId.HIN_CD) '品目コード
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.HIN_CD)
                 End With
                 ' 品目区分　常時「標準品目」
-                With .Fld(eFld_HIN_KBN)
+                With .Fld(fldId.HIN_SYU_BNR)
                     ' Item class is always written as 1 here, whatever the order line holds.
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 1)
                 End With
 
-                With .Fld(eFld_HIN_NM1) '品名１
+                With .Fld(fldId.HIN_NM1) '品名１
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.HIN_NM1)
                 End With
-                With .Fld(eFld_KIKAKU) '規格
+                With .Fld(fldId.KIKAKU) '規格
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.KIKAKU)
                 End With
                 '
@@ -151,26 +151,26 @@ Partial Public Class FRM_D11_001
                 If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                     ' Warehouse cells are written only when the warehouse option is on. Otherwise
                     ' they keep what the row already held.
-                    With .Fld(eFld_SOUKO_CD) '倉庫コード
+                    With .Fld(fldId.SOUKO_CD) '倉庫コード
                         SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SOUKO_CD)
                     End With
-                    With .Fld(eFld_SOUKO_RM) '倉庫略称
+                    With .Fld(fldId.SOUKO_RM) '倉庫略称
                         SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SOUKO_RM)
                     End With
-                    With .Fld(eFld_Sou_JIGYOU_CD) '【非表示】倉庫の事業コード
+                    With .Fld(fldId.Sou_JIGYOU_CD) '【非表示】倉庫の事業コード
                         SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Sou_JIGYOU_CD)
                     End With
                 End If
 
-                With .Fld(eFld_LOT_NO) 'ロットNo
+                With .Fld(fldId.LOT_NO) 'ロットNo
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.LOT_NO)
                 End With
 
-                With .Fld(eFld_LOT_RENBAN)		    'ロット連番
+                With .Fld(fldId.LOT_RENBAN)		    'ロット連番
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.LOT_RENBAN)
                 End With
 
-                With .Fld(eFld_SELL_BY_YMD)		    '使用期限
+                With .Fld(fldId.SELL_BY_YMD)		    '使用期限
                     SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SELL_BY_YMD)
                 End With
 
@@ -180,11 +180,11 @@ Partial Public Class FRM_D11_001
 
                 If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
                     ' Inner count and case count are written only when that option is on.
-                    ' eFld_CASE_SUR is written again later in all cases.
-                    With .Fld(eFld_IRI_SUR) '入数
+                    ' fldId.CASE_SUR is written again later in all cases.
+                    With .Fld(fldId.IRI_SUR) '入数
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.IRI_SUR)
                     End With
-                    With .Fld(eFld_CASE_SUR) 'ケース数
+                    With .Fld(fldId.CASE_SUR) 'ケース数
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.CASE_SUR)
                     End With
                 End If
@@ -193,58 +193,58 @@ Partial Public Class FRM_D11_001
                 strTanka_Fl = PI_MeiJLineNoInput.G_TANKA_FL
 
                 ' 単価ﾌﾗｸﾞ  スプレッド転送のみ
-                With .Fld(eFld_TANKA_FL) '単価ﾌﾗｸﾞ
+                With .Fld(fldId.TANKA_FL) '単価ﾌﾗｸﾞ
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.TANKA_FL)
                 End With
 
-                With .Fld(eFld_JUR) '重量
+                With .Fld(fldId.JUR) '重量
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.JUR)
                 End With
-                With .Fld(eFld_Hin_JUR_TANI_NM) '重量単位名
+                With .Fld(fldId.JUR_TANI_NM) '重量単位名
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hin_JUR_TANI_NM)
                 End With
 
 
                 ' 数量
-                With .Fld(eFld_SUR)
+                With .Fld(fldId.SUR)
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SUR)
                 End With
 
                 '受払数　スプレッド転送のみ
-                With .Fld(eFld_SyukkaCnt_Other) '他データ除き出荷回数
+                With .Fld(fldId.SyukkaCnt_Other) '他データ除き出荷回数
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SyukkaCnt_Other)
                 End With
-                With .Fld(eFld_SyukkaSUR_Other) '他データ除き出荷数量
+                With .Fld(fldId.SyukkaSur_Other) '他データ除き出荷数量
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SyukkaSur_Other)
                 End With
-                With .Fld(eFld_SyukkaJUR_Other) '他データ除き出荷重量
+                With .Fld(fldId.SyukkaJur_Other) '他データ除き出荷重量
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SyukkaJur_Other)
                 End With
-                With .Fld(eFld_SyukkaKIN_Other) '他データ除き出荷額
+                With .Fld(fldId.SyukkaKin_Other) '他データ除き出荷額
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SyukkaKin_Other)
                 End With
 
                 ' These lot totals take the full order line quantity, weight and amount. The
-                ' eFld_SUR and eFld_JUR cells get only the remaining part further down.
-                With .Fld(eFld_SyukkaSUR_Lot) '出荷数量（合計数）
+                ' fldId.SUR and fldId.JUR cells get only the remaining part further down.
+                With .Fld(fldId.JyuSur) '出荷数量（合計数）
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.SUR)
                 End With
-                With .Fld(eFld_SyukkaJUR_Lot) '出荷重量（合計数）
+                With .Fld(fldId.JyuJur) '出荷重量（合計数）
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.JUR)
                 End With
-                With .Fld(eFld_SyukkaKIN_Lot) '出荷額（合計数）
+                With .Fld(fldId.JyuKin) '出荷額（合計数）
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.KIN)
                 End With
 
 
-                With .Fld(eFld_TANI_NM) '単位
+                With .Fld(fldId.TANI_NM) '単位
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.TANI_NM)
                 End With
 
                 With .Fld(22) '原単価（小数点以下２桁）
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.GENTANKA)
                 End With
-                With .Fld(eFld_GenTnkZei) 'G単価（小数点以下２桁）
+                With .Fld(fldId.GEN_ZEIOFF_MOTO) 'G単価（小数点以下２桁）
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.GEN_ZEIOFF)
                 End With
 
@@ -253,13 +253,13 @@ Partial Public Class FRM_D11_001
                 If m_Target.TUKA_CD = "JPY" Then
                     '---------------------------------------------------------------------------------
                     decTmpTanka = PI_MeiJLineNoInput.TANKA    ' 単価（小数点以下４桁）
-                    With .Fld(eFld_TANKA) '単価（小数点以下４桁）
+                    With .Fld(fldId.TANKA) '単価（小数点以下４桁）
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpTanka)
                     End With
 
                     ' With no shipments from other data, the order amount is used unchanged. With
                     ' other shipments and a zero unit price, the amount is what remains after
-                    ' them. Otherwise it is recomputed from the full line values. eFld_Kin is
+                    ' them. Otherwise it is recomputed from the full line values. fldId.KIN is
                     ' overwritten near the end of this method.
                     If PI_MeiJLineNoInput.SyukkaCnt_Other = 0 Then
                         ' 出荷額 = 金額
@@ -275,12 +275,12 @@ Partial Public Class FRM_D11_001
                                           decTmpSur)
                         End If
                     End If
-                    With .Fld(eFld_Kin)
+                    With .Fld(fldId.KIN)
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpSur)
                     End With
 
                     ' In yen, the price column Fld(20) receives the same yen unit price as
-                    ' eFld_TANKA.
+                    ' fldId.TANKA.
                     decTmpJur = decTmpTanka
                     With .Fld(20)
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpJur)
@@ -319,7 +319,7 @@ Partial Public Class FRM_D11_001
                     decTmpTanka = COM07_RoundDecimal(decTmpJur * Me.txtRate.Value.Value, _
                                                      FK01.gKetaTANKA_SYOSU_DISP, _
                                                      CType(m_Toksk.KNG_HSU_FL, Com07_RoundKbn), False)
-                    With .Fld(eFld_TANKA) '単価（小数点以下４桁）
+                    With .Fld(fldId.TANKA) '単価（小数点以下４桁）
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpTanka)
                     End With
 
@@ -328,45 +328,45 @@ Partial Public Class FRM_D11_001
                     ' 1851.00, which becomes 1851.
                     decTmpSur = COM07_RoundDecimal(decGaiKin * Me.txtRate.Value.Value, _
                                                     0, CType(m_Toksk.KNG_HSU_FL, Com07_RoundKbn), False)
-                    With .Fld(eFld_Kin) '出荷額
+                    With .Fld(fldId.KIN) '出荷額
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpSur)
                     End With
                 End If
 
                 ' 備考１～
-                With .Fld(eFld_BIKOU1) '備考１
+                With .Fld(fldId.BIKOU) '備考１
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.BIKOU)
                 End With
-                With .Fld(eFld_BIKOU2) '備考２
+                With .Fld(fldId.BIKOU2) '備考２
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.BIKOU2)
                 End With
-                With .Fld(eFld_SyukkaZumiCHK) '出荷済みCHK
+                With .Fld(fldId.CHECK_MK) '出荷済みCHK
                     ' Any nonzero CHECK_MK marks the line as already shipped.
                     SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.CHECK_MK <> 0)
                 End With
-                With .Fld(eFld_KEIJYOU_CHK)    '計上済CHK
+                With .Fld(fldId.UGSF_FL)    '計上済CHK
                     SetCellValue_Boolean(spd1_Main, PI_FirstRow + .Dan, .Retu, False)
                 End With
 
                 ' 課税区分
-                With .Fld(eFld_KAZEI_CD) '課税区分
+                With .Fld(fldId.KAZEI_CD) '課税区分
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.KAZEI_CD)
                 End With
-                With .Fld(eFld_KAZEI_RM) '課税区分略称
+                With .Fld(fldId.KAZEI_RM) '課税区分略称
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.KAZEI_RM)
                 End With
 
-                With .Fld(eFld_CalcPtn) '処理タイプ 0：変化なし、1：発生又は自動変化、2：発生のみ
+                With .Fld(fldId.ZEIRIT_KBN) '処理タイプ 0：変化なし、1：発生又は自動変化、2：発生のみ
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                 End With
-                With .Fld(eFld_KAZEI_ZEIRITU)
+                With .Fld(fldId.ZEIRIT)
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, IDKazeiZeiritu)
                 End With
 
-                With .Fld(eFld_INPUT_ZEI_GAKU)  '入力消費税額
+                With .Fld(fldId.ZEIOFF)  '入力消費税額
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.ZEIOFF)
                 End With
-                With .Fld(eFld_ZEI_GAKU)        '消費税額
+                With .Fld(fldId.ZEI)        '消費税額
                     ' When DEN_NO is 999999999, the tax amount cell is zeroed instead of taking
                     ' the order's tax.
                     If m_UriNew.DEN_NO = 999999999 Then
@@ -375,29 +375,29 @@ Partial Public Class FRM_D11_001
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.ZEI)
                     End If
                 End With
-                With .Fld(eFld_HIN_SYU_CD)      '品目種別コード
+                With .Fld(fldId.HIN_SYU_CD)      '品目種別コード
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.HIN_SYU_CD)
                 End With
-                With .Fld(eFld_HIN_SYU_BNR)     '品種分類
+                With .Fld(fldId.HIN_SYU_BNR)     '品種分類
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.HIN_SYU_BNR)
                 End With
 
-                With .Fld(eFld_Hin_JIGYOU_CD)         ' 【非表示】品目の事業コード
+                With .Fld(fldId.Hin_JIGYOU_CD)         ' 【非表示】品目の事業コード
                     SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hin_JIGYOU_CD)
                 End With
-                With .Fld(eFld_Hin_LOT_FL)           ' 【非表示】品目ロットフラグ
+                With .Fld(fldId.Hin_LOT_FL)           ' 【非表示】品目ロットフラグ
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hin_LOT_FL)
                 End With
-                With .Fld(eFld_Hin_TANI_JUR)         ' 【非表示】品目単位重量
+                With .Fld(fldId.Hin_TANI_JUR)         ' 【非表示】品目単位重量
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hin_TANI_JUR)
                 End With
-                With .Fld(eFld_Hin_HIRI_SUR)         ' 【非表示】品目比率数量
+                With .Fld(fldId.Hin_HIRI_SUR)         ' 【非表示】品目比率数量
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hin_HIRI_SUR)
                 End With
-                With .Fld(eFld_Hin_ZAIKO_YOUHI)      ' 【非表示】品目在庫要否
+                With .Fld(fldId.Hin_ZAIKO_YOUHI)      ' 【非表示】品目在庫要否
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hin_ZAIKO_YOUHI)
                 End With
-                With .Fld(eFld_HIN_GENKA_HOU)      ' 【非表示】品目原価計算方法
+                With .Fld(fldId.Hin_GENKA_HOU)      ' 【非表示】品目原価計算方法
                     SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.Hin_GENKA_HOU)
                 End With
 
@@ -405,13 +405,13 @@ Partial Public Class FRM_D11_001
                 ' 30 already shipped by other data gives 70. It overwrites the quantity written
                 ' earlier.
                 decShiireKin = (PI_MeiJLineNoInput.SUR - PI_MeiJLineNoInput.SyukkaSur_Other)
-                With .Fld(eFld_SUR) '数量
+                With .Fld(fldId.SUR) '数量
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decShiireKin)
                 End With
                 ' decShiireTanka holds the remaining weight, not a unit price. It overwrites the
                 ' weight written earlier.
                 decShiireTanka = PI_MeiJLineNoInput.JUR - PI_MeiJLineNoInput.SyukkaJur_Other
-                With .Fld(eFld_JUR) '重量
+                With .Fld(fldId.JUR) '重量
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decShiireTanka)
                 End With
 
@@ -425,7 +425,7 @@ Partial Public Class FRM_D11_001
                 Else
                     decTmpCaseSur = 0
                 End If
-                With .Fld(eFld_CASE_SUR) 'ケース数
+                With .Fld(fldId.CASE_SUR) 'ケース数
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpCaseSur)
                 End With
 
@@ -441,18 +441,18 @@ Partial Public Class FRM_D11_001
                     PI_MeiJLineNoInput.GenTnk_ZaikoTnk = PI_MeiJLineNoInput.Hin_ZAIKO_TNK_NUKI
                 End If
 
-                With .Fld(eFld_GenTnk_Standard) '返品の戻し
+                With .Fld(fldId.GenTnk_Standard) '返品の戻し
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.GenTnk_Standard)
                 End With
 
-                With .Fld(eFld_GenTnk_ZaikoTnk) '返品の戻し
+                With .Fld(fldId.GenTnk_ZaikoTnk) '返品の戻し
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.GenTnk_ZaikoTnk)
                 End With
 
                 ' The lot cost price is written only for lot-costed items. For other items that
                 ' cell keeps its previous value.
                 If PI_MeiJLineNoInput.Hin_GENKA_HOU = genmGenkaHou.Lot Then
-                    With .Fld(eFld_GenTnk_LotTnk) '返品の戻し
+                    With .Fld(fldId.GenTnk_Lot) '返品の戻し
                         SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, PI_MeiJLineNoInput.GENTANKA)
                     End With
                 End If
@@ -473,7 +473,7 @@ Partial Public Class FRM_D11_001
                         decTmpGenTnk = PI_MeiJLineNoInput.GENTANKA
                     Else
                         Select Case PI_MeiJLineNoInput.Hin_GENKA_HOU
-                            Case genmGenkaHou.LastSir, genmGenkaHou.MovAvg, genmGenkaHou.AdjAvg   ' 最終仕入
+                            Case genmGenkaHou.LastSir, genmGenkaHou.SoukoMovingAvg, genmGenkaHou.MonthAvg   ' 最終仕入
                                 decTmpGenTnk = PI_MeiJLineNoInput.GenTnk_ZaikoTnk
                             Case Else
                                 decTmpGenTnk = PI_MeiJLineNoInput.GenTnk_Standard
@@ -488,10 +488,10 @@ Partial Public Class FRM_D11_001
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpGenTnk)
                 End With
 
-                ' eFld_TANKA is reset to the order's unit price in both currency branches. In the
+                ' fldId.TANKA is reset to the order's unit price in both currency branches. In the
                 ' foreign branch, this replaces the rate-converted price written earlier.
                 decTmpTanka = PI_MeiJLineNoInput.TANKA
-                With .Fld(eFld_TANKA) '単価（小数点以下４桁）
+                With .Fld(fldId.TANKA) '単価（小数点以下４桁）
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpTanka)
                 End With
 
@@ -509,11 +509,11 @@ Partial Public Class FRM_D11_001
                                              decTmpGenZei)
                 End If
 
-                With .Fld(eFld_GenTnkZei)
+                With .Fld(fldId.GEN_ZEIOFF_MOTO)
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpGenZei)
                 End With
 
-                ' This is the final amount left in eFld_Kin, based on remaining weight, case count
+                ' This is the final amount left in fldId.KIN, based on remaining weight, case count
                 ' and quantity. Example with a zero unit price: KIN 10000 less 3000 from other
                 ' data gives 7000.
                 If PI_MeiJLineNoInput.SyukkaCnt_Other = 0 Then
@@ -530,7 +530,7 @@ Partial Public Class FRM_D11_001
                     End If
                 End If
 
-                With .Fld(eFld_Kin)
+                With .Fld(fldId.KIN)
                     SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTmpSur)
                 End With
             End With
@@ -538,13 +538,13 @@ Partial Public Class FRM_D11_001
             ' 新規作成(WES_KOUMOKU)時　または　修正(WES_UPDATE)かつ選択番号=0の時　行の削除を許可する。
             If m_GamenKyoka.RowDel AndAlso m_UriNew.DEN_NO <> 999999999 Then
                 With m_SpdInfo
-                    spd1_Main.Cells(PI_FirstRow + .Fld(eFld_JLINESEQ).Dan, .Fld(eFld_JLINESEQ).Retu).Locked = False
-                    SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(eFld_JLINESEQ).Dan, .Fld(eFld_JLINESEQ).Retu, True)
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                    SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
                 End With
             Else
                 With m_SpdInfo
-                    spd1_Main.Cells(PI_FirstRow + .Fld(eFld_JLINESEQ).Dan, .Fld(eFld_JLINESEQ).Retu).Locked = True
-                    SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(eFld_JLINESEQ).Dan, .Fld(eFld_JLINESEQ).Retu, False)
+                    spd1_Main.Cells(PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                    SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False)
                 End With
             End If
 
@@ -578,8 +578,8 @@ Partial Public Class FRM_D11_001
                     With m_SpdInfo
                         ' This unlocks the delete check on the filled block whenever deletion is
                         ' allowed. It applies even when the earlier check left it locked.
-                        spd1_Main.Cells(PI_FirstRow + .Fld(eFld_JLINESEQ).Dan, .Fld(eFld_JLINESEQ).Retu).Locked = False
-                        SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(eFld_JLINESEQ).Dan, .Fld(eFld_JLINESEQ).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                        SetCellState_Editable(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True)
                     End With
                 End If
 

@@ -253,7 +253,7 @@ Partial Public Class FRM_D11_001
             End If
 
             '課税設定
-            nRet = FK07.FK07_SetKazeiLst(genmZeibun.gkhnUri, m_KazeiUri, Me.cboEditor_Kazei, strMsg)
+            nRet = FK07.FK07_SetKazeiLst(genmZeibun.Uri, m_KazeiUri, Me.cboEditor_Kazei, strMsg)
             If nRet < 0 Then
                 Exit Try
             End If

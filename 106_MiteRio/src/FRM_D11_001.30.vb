@@ -48,29 +48,29 @@ Partial Public Class FRM_D11_001
         Dim decGAI_KIN_CALC As Decimal
 
         Try
-            strDENKU_CD = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.電区).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.電区).Retu), String)
+            strDENKU_CD = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu), String)
             ' idx picks the m_Denku entry whose SUR_FUGO and TANKA_FUGO give the signs applied
             ' below.
             idx = FK07_GetDenkuIdx(m_Denku, strDENKU_CD)
-            strNAFUDA_CD = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.名札).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.名札).Retu), String)
+            strNAFUDA_CD = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JYU_NO).Dan, m_SpdInfo.Fld(fldId.JYU_NO).Retu), String)
 
             If FK01.gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
 
-                decIRISU = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.入数).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.入数).Retu), Decimal)
+                decIRISU = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, m_SpdInfo.Fld(fldId.CASE_SUR).Retu), Decimal)
             End If
 
-            strZAI_CD_MOTO = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.材質).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.材質).Retu), String)
-            strKNR_CD_MOTO = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.形状).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.形状).Retu), String)
-            decSUR = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.数量).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.数量).Retu), Decimal)
-            decCOMMIS_TNK = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.手数料単価).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.手数料単価).Retu), Decimal)
-            decTANKA = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Retu), Decimal)
-            decKIN = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.材料費).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.材料費).Retu), Decimal)
-            decGAI_TANKA = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価).Retu), Decimal)
+            strZAI_CD_MOTO = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu), String)
+            strKNR_CD_MOTO = CType(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA_FL).Dan, m_SpdInfo.Fld(fldId.TANKA_FL).Retu), String)
+            decSUR = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu), Decimal)
+            decCOMMIS_TNK = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu), Decimal)
+            decTANKA = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu), Decimal)
+            decKIN = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu), Decimal)
+            decGAI_TANKA = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu), Decimal)
 
-            intLOT_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.LOT管理).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.LOT管理).Retu), genmLotFl)
-            decLOT_SUR = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.LOT数量).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.LOT数量).Retu), Decimal)
-            intZAI_YOHI = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.資材要否).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.資材要否).Retu), genmZaikoYouhi)
-            intGENKA_HOU = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.原価方法).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.原価方法).Retu), genmGenkaHou)
+            intLOT_FL = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu), genmLotFl)
+            decLOT_SUR = CType(SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan, m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu), Decimal)
+            intZAI_YOHI = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Dan, m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Retu), genmZaikoYouhi)
+            intGENKA_HOU = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Dan, m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Retu), genmGenkaHou)
 
 
             If FK01.gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
@@ -79,7 +79,7 @@ Partial Public Class FRM_D11_001
                 ' 入数 12 with SUR_FUGO -1 becomes -12, and -12 with SUR_FUGO 1 becomes 12.
                 decIRISU = System.Math.Abs(decIRISU) * CType(m_Denku(idx).SUR_FUGO, Decimal)
 
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.入数).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.入数).Retu, decIRISU)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, m_SpdInfo.Fld(fldId.CASE_SUR).Retu, decIRISU)
 
             End If
 
@@ -88,26 +88,26 @@ Partial Public Class FRM_D11_001
             ' with SUR_FUGO -1 is stored and used as -5.
             decSUR = System.Math.Abs(decSUR) * CType(m_Denku(idx).SUR_FUGO, Decimal)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.数量).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.数量).Retu, decSUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, decSUR)
 
             ' The commission unit price follows the quantity sign SUR_FUGO, not TANKA_FUGO.
             decCOMMIS_TNK = System.Math.Abs(decCOMMIS_TNK) * CType(m_Denku(idx).SUR_FUGO, Decimal)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.手数料単価).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.手数料単価).Retu, decCOMMIS_TNK)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, decCOMMIS_TNK)
 
             ' Price-like fields (単価, 材料費, 外貨単価) take TANKA_FUGO. For example, 単価 300 with
             ' TANKA_FUGO -1 becomes -300.
             decTANKA = System.Math.Abs(decTANKA) * CType(m_Denku(idx).TANKA_FUGO, Decimal)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Retu, decTANKA)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan, m_SpdInfo.Fld(fldId.GENTANKA).Retu, decTANKA)
 
             decKIN = System.Math.Abs(decKIN) * CType(m_Denku(idx).TANKA_FUGO, Decimal)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.材料費).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.材料費).Retu, decKIN)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, decKIN)
 
             decGAI_TANKA = System.Math.Abs(decGAI_TANKA) * CType(m_Denku(idx).TANKA_FUGO, Decimal)
 
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価).Dan, m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価).Retu, decGAI_TANKA)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, decGAI_TANKA)
 
             '電区別処理
             Select Case strDENKU_CD
@@ -117,12 +117,12 @@ Partial Public Class FRM_D11_001
                     '表示行をクリア
                     If strNAFUDA_CD = "" Then
                         '有次行表示用
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
                         ' For codes 510 to 531 the only step is clearing 他電区CD and 他名札CD, and only
                         ' when no 名札 is entered.
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
                     End If
 
                 ' With no 名札, this group clears the same two cells as above. With a 名札, it also
@@ -133,51 +133,51 @@ Partial Public Class FRM_D11_001
                     '表示行をクリア
                     If strNAFUDA_CD = "" Then
                         '有次行表示用
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
                     Else
                         ' Warehouse cells are cleared only when FK01.gunyUSE_SOUKO is Ari.
                         If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             '倉庫
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.搬出倉庫CD).Dan _
-                                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.搬出倉庫CD).Retu, "")
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.搬入倉庫CD).Dan _
-                                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.搬入倉庫CD).Retu, "")
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.倉庫CD接頭辞).Dan _
-                                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.倉庫CD接頭辞).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan _
+                                                                        , m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan _
+                                                                        , m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Dan _
+                                                                        , m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Retu, "")
                         End If
 
                         '工程CD
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.工程CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.工程CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
                         '工程連番
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.工程連番).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.工程連番).Retu, 0)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
 
                         '日付
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.日付).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.日付).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SELL_BY_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.SELL_BY_YMD).Retu, "")
 
                         '委託倉庫(有次行)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.委託倉庫CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.委託倉庫CD).Retu, "")
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Retu, 0)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
 
                         ' decTANKA is zeroed locally as well as in the cell, because the cost
                         ' computed after the Select reads decTANKA. The zero written to 原価 next is
                         ' replaced by that computed cost.
                         decTANKA = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Retu, decTANKA)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.原価).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.原価).Retu, Decimal.Zero)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.GENTANKA).Retu, decTANKA)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GEN_ZEIOFF_MOTO).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.GEN_ZEIOFF_MOTO).Retu, Decimal.Zero)
 
                         '生地リール専用
-                        SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.生地リール不足).Dan _
-                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.生地リール不足).Retu, False)
+                        SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan _
+                                                    , m_SpdInfo.Fld(fldId.DelChk).Retu, False)
                     End If
 
                 ' Same steps as 512, 522 and 532.
@@ -186,197 +186,197 @@ Partial Public Class FRM_D11_001
                     '表示行をクリア
                     If strNAFUDA_CD = "" Then
                         '有次行表示用
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
                     Else
                         ' Warehouse cells are cleared only when FK01.gunyUSE_SOUKO is Ari.
                         If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             '倉庫
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.搬出倉庫CD).Dan _
-                                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.搬出倉庫CD).Retu, "")
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.搬入倉庫CD).Dan _
-                                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.搬入倉庫CD).Retu, "")
-                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.倉庫CD接頭辞).Dan _
-                                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.倉庫CD接頭辞).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan _
+                                                                        , m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan _
+                                                                        , m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, "")
+                            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Dan _
+                                                                        , m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Retu, "")
                         End If
 
                         '工程情報入力
                         '工程CD
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.工程CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.工程CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
                         '工程連番
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.工程連番).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.工程連番).Retu, 0)
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
 
                         '日付
-                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.日付).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.日付).Retu, "")
+                        SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SELL_BY_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.SELL_BY_YMD).Retu, "")
 
                         '委託倉庫(有次行)
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.委託倉庫CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.委託倉庫CD).Retu, "")
-                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Retu, 0)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                        SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
 
                         ' decTANKA is zeroed locally so the cost calculation below sees the
                         ' cleared price. The 原価 zero is later overwritten by the computed cost.
                         decTANKA = 0
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Retu, decTANKA)
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.原価).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.原価).Retu, Decimal.Zero)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.GENTANKA).Retu, decTANKA)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GEN_ZEIOFF_MOTO).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.GEN_ZEIOFF_MOTO).Retu, Decimal.Zero)
 
                         '生地リール専用
-                        SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.生地リール不足).Dan _
-                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.生地リール不足).Retu, False)
+                        SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan _
+                                                    , m_SpdInfo.Fld(fldId.DelChk).Retu, False)
                     End If
 
                 ' Every other code, including 590 and 591, resets the whole line. This covers 名札,
                 ' quantities, prices, amounts, reel, order, lot and standard fields.
                 Case Else
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.名札).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.名札).Retu, "")
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.他電区CD).Retu, "")
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.他名札CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JYU_NO).Dan _
+                                                            , m_SpdInfo.Fld(fldId.JYU_NO).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
 
                     If FK01.gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                         '倉庫
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.搬出倉庫CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.搬出倉庫CD).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.搬入倉庫CD).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.搬入倉庫CD).Retu, "")
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.倉庫CD接頭辞).Dan _
-                                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.倉庫CD接頭辞).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, "")
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Dan _
+                                                                    , m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Retu, "")
                     End If
 
                     '工程CD
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.工程CD).Dan _
-                                                                , m_SpdInfo.Fld(_Idx_D11_001_STD.工程CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
                     '工程連番
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.工程連番).Dan _
-                                                                , m_SpdInfo.Fld(_Idx_D11_001_STD.工程連番).Retu, 0)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                                , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
 
 
                     '日付
-                    SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.日付).Dan _
-                                                                , m_SpdInfo.Fld(_Idx_D11_001_STD.日付).Retu, "")
+                    SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SELL_BY_YMD).Dan _
+                                                                , m_SpdInfo.Fld(fldId.SELL_BY_YMD).Retu, "")
 
                     '委託倉庫(有次行)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.委託倉庫CD).Dan _
-                                                                , m_SpdInfo.Fld(_Idx_D11_001_STD.委託倉庫CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                                , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
 
                     ' The case-count and 入数 cells are cleared only in IRISU mode. decIRISU is
                     ' zeroed with them so the calculations use 0.
                     If FK01.gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.ケース数).Dan _
-                                                                , m_SpdInfo.Fld(_Idx_D11_001_STD.ケース数).Retu, Decimal.Zero)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.IRI_SUR).Dan _
+                                                                , m_SpdInfo.Fld(fldId.IRI_SUR).Retu, Decimal.Zero)
 
                         decIRISU = 0
 
-                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.入数).Dan _
-                                                    , m_SpdInfo.Fld(_Idx_D11_001_STD.入数).Retu, decIRISU)
+                        SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan _
+                                                    , m_SpdInfo.Fld(fldId.CASE_SUR).Retu, decIRISU)
                     End If
 
                     ' Both codes return to "P", so the cost and amount calculations below use "P"
                     ' and not the codes read from the cells.
                     strZAI_CD_MOTO = "P"
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.形状).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.形状).Retu, strZAI_CD_MOTO)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA_FL).Dan _
+                                            , m_SpdInfo.Fld(fldId.TANKA_FL).Retu, strZAI_CD_MOTO)
                     strKNR_CD_MOTO = "P"
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.形状).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.形状).Retu, strKNR_CD_MOTO)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA_FL).Dan _
+                                            , m_SpdInfo.Fld(fldId.TANKA_FL).Retu, strKNR_CD_MOTO)
 
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Dan _
-                                                , m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Retu, 0)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
 
                     ' Each local is zeroed together with its cell, because the calculations after
                     ' the Select read these locals.
                     decSUR = 0
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.数量).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.数量).Retu, decSUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan _
+                                                            , m_SpdInfo.Fld(fldId.JUR).Retu, decSUR)
                     '単位
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.単位CD).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.単位CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANI_NM).Dan _
+                                                            , m_SpdInfo.Fld(fldId.TANI_NM).Retu, "")
                     '##202509手数料修正2次
                     decCOMMIS_TNK = 0
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.手数料単価).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.手数料単価).Retu, decCOMMIS_TNK)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.手数料区分).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.手数料区分).Retu, "")
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan _
+                                                            , m_SpdInfo.Fld(fldId.SUR).Retu, decCOMMIS_TNK)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
 
                     decTANKA = 0
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.単価).Retu, decTANKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.原価).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.原価).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GENTANKA).Dan _
+                                                            , m_SpdInfo.Fld(fldId.GENTANKA).Retu, decTANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GEN_ZEIOFF_MOTO).Dan _
+                                                            , m_SpdInfo.Fld(fldId.GEN_ZEIOFF_MOTO).Retu, Decimal.Zero)
 
                     decKIN = 0
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.材料費).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.材料費).Retu, decKIN)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.金額).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.金額).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan _
+                                                            , m_SpdInfo.Fld(fldId.TANKA).Retu, decKIN)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan _
+                                                            , m_SpdInfo.Fld(fldId.KIN).Retu, Decimal.Zero)
 
                     decGAI_TANKA = 0
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価).Retu, decGAI_TANKA)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.外貨金額).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.外貨金額).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan _
+                                                            , m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, decGAI_TANKA)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_KIN).Dan _
+                                                            , m_SpdInfo.Fld(fldId.GAI_KIN).Retu, Decimal.Zero)
 
                     '生地リール専用
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.生地リールNO).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.生地リールNO).Retu, "")
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.生地リールCD).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.生地リールCD).Retu, "")
-                    SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.生地リール不足).Dan _
-                                                , m_SpdInfo.Fld(_Idx_D11_001_STD.生地リール不足).Retu, False)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                    SpdComm.SetCellValue_Boolean(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan _
+                                                , m_SpdInfo.Fld(fldId.DelChk).Retu, False)
 
                     '発注行連番
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.発注行連番).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.発注行連番).Retu, "")
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.備考).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.備考).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.BIKOU).Dan _
+                                                            , m_SpdInfo.Fld(fldId.BIKOU).Retu, "")
                     '委託単価連番
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.委託単価連番).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.委託単価連番).Retu, 0)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.発注連番).Dan _
-                                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.発注連番).Retu, 0)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.外貨原価単価).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.外貨原価単価).Retu, Decimal.Zero)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価テーブル).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.外貨単価テーブル).Retu, Decimal.Zero)
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.特殊品LOTNO).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.特殊品LOTNO).Retu, "")
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.合計行).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.合計行).Retu, 0)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                                            , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan _
+                                            , m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan _
+                                            , m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_IN_YMD).Dan _
+                                            , m_SpdInfo.Fld(fldId.LOT_IN_YMD).Retu, "")
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                            , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, 0)
 
                     'LOT管理
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.LOTNO).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.LOTNO).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_NO).Dan _
+                                            , m_SpdInfo.Fld(fldId.LOT_NO).Retu, "")
                     ' intLOT_FL is reset locally to Normal because AutoCalc_Genka takes intLOT_FL.
                     intLOT_FL = genmLotFl.Normal
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.LOT管理).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.LOT管理).Retu, intLOT_FL)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan _
+                                            , m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu, intLOT_FL)
                     decLOT_SUR = 0
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.LOT数量).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.LOT数量).Retu, decLOT_SUR)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.LOT金額).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.LOT金額).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan _
+                                            , m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu, decLOT_SUR)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan _
+                                            , m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu, Decimal.Zero)
                     intZAI_YOHI = genmZaikoYouhi.NotNeed
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.資材要否).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.資材要否).Retu, intZAI_YOHI)
-                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.原価方法).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.原価方法).Retu, 0)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.標準規格数量).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.標準規格数量).Retu, Decimal.Zero)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.標準単価).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.標準単価).Retu, Decimal.Zero)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Dan _
-                                            , m_SpdInfo.Fld(_Idx_D11_001_STD.標準品種別).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Dan _
+                                            , m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Retu, intZAI_YOHI)
+                    SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Dan _
+                                            , m_SpdInfo.Fld(fldId.Hin_GENKA_HOU).Retu, 0)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan _
+                                            , m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan _
+                                            , m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu, Decimal.Zero)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan _
+                                            , m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, Decimal.Zero)
 
             End Select
 
@@ -387,8 +387,8 @@ Partial Public Class FRM_D11_001
                 ' The cost just computed uses the 材質 code (strZAI_CD_MOTO). The amount below uses
                 ' the 形状 code (strKNR_CD_MOTO). Both use the sign-normalised locals and
                 ' m_Toksk.KNG_HSU_FL.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(_Idx_D11_001_STD.原価).Dan _
-                                                          , .Fld(_Idx_D11_001_STD.原価).Retu, decGENKA_CALC)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GEN_ZEIOFF_MOTO).Dan _
+                                                          , .Fld(fldId.GEN_ZEIOFF_MOTO).Retu, decGENKA_CALC)
                 ' 原価計算後
                 SpdInput_On_Genka(PI_FirstRow, False)
 
@@ -400,8 +400,8 @@ Partial Public Class FRM_D11_001
 
                     ' The yen amount is recalculated only when m_Target.TUKA_CD is "JPY". In that
                     ' case 外貨金額 is not touched here.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(_Idx_D11_001_STD.金額).Dan _
-                                                            , .Fld(_Idx_D11_001_STD.金額).Retu, decKIN_CALC)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan _
+                                                            , .Fld(fldId.KIN).Retu, decKIN_CALC)
                     '金額計算後
                     SpdInput_On_Kin(PI_FirstRow, False)
                 Else
@@ -412,8 +412,8 @@ Partial Public Class FRM_D11_001
                     ' For any other currency, only 外貨金額 is recalculated, with
                     ' m_Target.GAI_KIN_KETA passed in. 金額 keeps its current value unless Case Else
                     ' has already zeroed it.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(_Idx_D11_001_STD.外貨金額).Dan _
-                                          , .Fld(_Idx_D11_001_STD.外貨金額).Retu, decGAI_KIN_CALC)
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_KIN).Dan _
+                                          , .Fld(fldId.GAI_KIN).Retu, decGAI_KIN_CALC)
 
                     '外貨金額計算後
                     SpdInput_On_GaiKin(PI_FirstRow, False)
@@ -450,10 +450,10 @@ Partial Public Class FRM_D11_001
                     If m_GamenKyoka.RowDel Then
                         ' The row-number cell is unlocked and made editable only when row deletion
                         ' is permitted.
-                        spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.行番号).Dan _
-                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.行番号).Retu).Locked = False
-                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(_Idx_D11_001_STD.行番号).Dan _
-                                                        , m_SpdInfo.Fld(_Idx_D11_001_STD.行番号).Retu, True)
+                        spd1_Main.Cells(PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan _
+                                                        , m_SpdInfo.Fld(fldId.DelChk).Retu).Locked = False
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DelChk).Dan _
+                                                        , m_SpdInfo.Fld(fldId.DelChk).Retu, True)
                     End If
 
 

@@ -358,7 +358,7 @@ Partial Public Class FRM_D11_001
                         ' The cost method chooses the cost source: stock cost, lot cost, or the
                         ' product master cost.
                         Select Case PI_HinStruct.GENKA_HOU
-                            Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.JidouKariage, FKDef.genmGenkaHou.BetuTenkaiHou
+                            Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.SoukoMovingAvg, FKDef.genmGenkaHou.MonthAvg
                                 L_TUKA_TANKA = L_ZAI_GEN_TNK_NUKI
 
                             Case FKDef.genmGenkaHou.Lot

@@ -569,7 +569,7 @@ Partial Public Class FRM_D11_001
                     ' to check the master.
                     nRtn = m_clsKaisyu.GetOneKaisyu(m_sKaisyuCd, .GokeiKin_for_KaisyuYoteiData, .KaisyuMstRec, strMsg)
                     If nRtn <> 0 Then
-                        If nRtn = CLS_COM03_GetKaisyuList.enmMsg.NotExist_Search Then
+                        If nRtn = Com01Def.Com01Err.Inv Then
                             strMsg = "" & _
                                 "回収・支払方法マスタのデータが不足しているため、" & vbCrLf & _
                                 "都度締切の回収予定データを作成できません。" & vbCrLf & _

@@ -84,11 +84,11 @@ Partial Public Class FRM_D11_001
                 End If
                 .VESSEL_NAME = m_Target.VESSEL_NAME
                 .MEMO = m_Target.MEMO
-                .DEN_FL = genmDenFl.Mi
+                .DEN_FL = 0
                 'FK08_ProcDenHakkoFL()で再設定される
-                .PACKLIST_FL = genmPackListFl.Mi
+                .PACKLIST_FL = 0
                 'FK08_ProcDenHakkoFL()で再設定される
-                .INVOICE_FL = genmInvoiceFl.Mi
+                .INVOICE_FL = 0
                 .INPMAN = gstrInpMan
                 .KNG_HSU_FL = m_Toksk.KNG_HSU_FL
                 .TAX_HSU_FL = m_Toksk.TAX_HSU_FL
@@ -195,7 +195,7 @@ LABEL_EXIT:
 
                     ' A MeiSeq of 0 marks a record added on screen. Any other value must match a
                     ' MEI_SEQ in m_UriOld.Bd.
-                    ret = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.MeiSeq).Dan, .Fld(cMeisaiSpdClmNo.MeiSeq).Retu)
+                    ret = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu)
 
                     Select Case ret
                         Case 0
@@ -225,7 +225,7 @@ LABEL_EXIT:
                     End Select
 
                     '(DelChk)行削除ﾁｪｯｸ
-                    W_Uri.DelChk = SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(cMeisaiSpdClmNo.DelChk).Dan, .Fld(cMeisaiSpdClmNo.DelChk).Retu)
+                    W_Uri.DelChk = SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
                     '(LINE_NO)行番号
                     With spd1_Main.RowHeader.Cells(i, 0)
                         ' LINE_NO comes from the row header of the record's first row, and a
@@ -237,118 +237,118 @@ LABEL_EXIT:
                         End If
                     End With
                     '(JDATA_NO)受注データ番号
-                    W_Uri.JDATA_NO = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.JDataNo).Dan, .Fld(cMeisaiSpdClmNo.JDataNo).Retu)
+                    W_Uri.JDATA_NO = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu)
                     '(JYU_NO)受注№
-                    W_Uri.JYU_NO = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.JyuNo).Dan, .Fld(cMeisaiSpdClmNo.JyuNo).Retu)
+                    W_Uri.JYU_NO = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu)
                     '(CNTER_JYU)受注データ内行カウンタ
-                    W_Uri.CNTER_Jyu = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.CntrJyu).Dan, .Fld(cMeisaiSpdClmNo.CntrJyu).Retu)
+                    W_Uri.CNTER_Jyu = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.JCNTER).Dan, .Fld(fldId.JCNTER).Retu)
                     '(JMEI_SEQ)受注明細SEQ
-                    W_Uri.JMEI_SEQ = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.JmeiSeq).Dan, .Fld(cMeisaiSpdClmNo.JmeiSeq).Retu)
+                    W_Uri.JMEI_SEQ = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu)
                     '(JLINE_NO)明細行番号
-                    W_Uri.JLINE_NO = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.JLineNo).Dan, .Fld(cMeisaiSpdClmNo.JLineNo).Retu)
+                    W_Uri.JLINE_NO = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu)
                     '(DENKU_CD)伝区
-                    W_Uri.DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.DenkuCd).Dan, .Fld(cMeisaiSpdClmNo.DenkuCd).Retu)
+                    W_Uri.DENKU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     '(DENKU_RM)伝区名
-                    W_Uri.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.DenkuRm).Dan, .Fld(cMeisaiSpdClmNo.DenkuRm).Retu)
+                    W_Uri.DENKU_RM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu)
                     '伝区データ検索
                     idxWk = FK07_GetDenkuIdx(m_DenkuUriAll, W_Uri.DENKU_CD)
                     '単価更新フラグ
                     W_Uri.TANKA_UPD_FL = m_DenkuUriAll(idxWk).TANKA_UPD_FL
                     '(HIN_CD)品CD
-                    W_Uri.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinCd).Dan, .Fld(cMeisaiSpdClmNo.HinCd).Retu)
+                    W_Uri.HIN_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     '(HIN_NM1)品名
-                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinNm1).Dan, .Fld(cMeisaiSpdClmNo.HinNm1).Retu).Trim()
+                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu).Trim()
                     '(KIKAKU)規格
-                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Kikaku).Dan, .Fld(cMeisaiSpdClmNo.Kikaku).Retu).Trim()
+                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu).Trim()
                     '保管倉庫使用の場合
                     If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                         '(SOUKO_CD)倉庫CD
-                        W_Uri.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.SoukoCd).Dan, .Fld(cMeisaiSpdClmNo.SoukoCd).Retu)
+                        W_Uri.SOUKO_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
                         '(SOUKO_RM)倉庫名
-                        W_Uri.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.SoukoRm).Dan, .Fld(cMeisaiSpdClmNo.SoukoRm).Retu)
+                        W_Uri.SOUKO_RM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu)
                         ' Warehouse columns are read only when warehouse use is on. Otherwise an
                         ' existing record keeps its loaded values for these fields.
-                        W_Uri.Sou_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.SouJigyouCd).Dan, .Fld(cMeisaiSpdClmNo.SouJigyouCd).Retu)
+                        W_Uri.Sou_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.Sou_JIGYOU_CD).Dan, .Fld(fldId.Sou_JIGYOU_CD).Retu)
                     End If
                     '(LOT_NO)ロット№
-                    W_Uri.LOT_NO = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.LotNo).Dan, .Fld(cMeisaiSpdClmNo.LotNo).Retu).Trim()
+                    W_Uri.LOT_NO = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu).Trim()
                     '(LOT_RENBAN)ロット連番
-                    W_Uri.LOT_RENBAN = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.LotRenban).Dan, .Fld(cMeisaiSpdClmNo.LotRenban).Retu)
+                    W_Uri.LOT_RENBAN = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu)
                     '(SELL_BY_YMD)賞味期限
-                    W_Uri.SELL_BY_YMD = SpdComm.GetCellValue_Date(spd1_Main, i + .Fld(cMeisaiSpdClmNo.SellByYmd).Dan, .Fld(cMeisaiSpdClmNo.SellByYmd).Retu)
+                    W_Uri.SELL_BY_YMD = SpdComm.GetCellValue_Date(spd1_Main, i + .Fld(fldId.SELL_BY_YMD).Dan, .Fld(fldId.SELL_BY_YMD).Retu)
                     ' Unlike SELL_BY_YMD, the lot receipt date is kept as a trimmed string.
-                    W_Uri.LOT_IN_YMD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.LotInYmd).Dan, .Fld(cMeisaiSpdClmNo.LotInYmd).Retu).Trim()
+                    W_Uri.LOT_IN_YMD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.LOT_IN_YMD).Dan, .Fld(fldId.LOT_IN_YMD).Retu).Trim()
                     '入数ケース数使用の場合
                     If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
                         '(IRI_SUR)入数
-                        W_Uri.IRI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.IriSur).Dan, .Fld(cMeisaiSpdClmNo.IriSur).Retu)
+                        W_Uri.IRI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)
                         '(CASE_SUR)ケース数
-                        W_Uri.CASE_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.CaseSur).Dan, .Fld(cMeisaiSpdClmNo.CaseSur).Retu)
+                        W_Uri.CASE_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)
                     End If
                     '(G_TANKA_FL)
-                    W_Uri.G_TANKA_FL = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.GTankaFl).Dan, .Fld(cMeisaiSpdClmNo.GTankaFl).Retu).Trim()
+                    W_Uri.G_TANKA_FL = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu).Trim()
                     '(TANKA_FL)
-                    W_Uri.TANKA_FL = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.TankaFl).Dan, .Fld(cMeisaiSpdClmNo.TankaFl).Retu).Trim()
+                    W_Uri.TANKA_FL = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.TANKA_FL).Dan, .Fld(fldId.TANKA_FL).Retu).Trim()
                     '(JUR)重量
-                    W_Uri.JUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Jur).Dan, .Fld(cMeisaiSpdClmNo.Jur).Retu)
+                    W_Uri.JUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
                     '(SUR)数量
-                    W_Uri.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Sur).Dan, .Fld(cMeisaiSpdClmNo.Sur).Retu)
+                    W_Uri.SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
                     '(TANI_NM)単位名
-                    W_Uri.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.TaniNm).Dan, .Fld(cMeisaiSpdClmNo.TaniNm).Retu)
+                    W_Uri.TANI_NM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu)
                     '(GENTANKA)原単価
-                    W_Uri.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.GenTanka).Dan, .Fld(cMeisaiSpdClmNo.GenTanka).Retu)
+                    W_Uri.GENTANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GENTANKA).Dan, .Fld(fldId.GENTANKA).Retu)
                     '(GEN_ZEIOFF_MOTO)元税抜原単価
-                    W_Uri.GEN_ZEIOFF_MOTO = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.GenZeioffMoto).Dan, .Fld(cMeisaiSpdClmNo.GenZeioffMoto).Retu)
-                    W_Uri.GEN_ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.GenZeioff).Dan, .Fld(cMeisaiSpdClmNo.GenZeioff).Retu)
-                    W_Uri.HAIFU_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HaifuKin).Dan, .Fld(cMeisaiSpdClmNo.HaifuKin).Retu)
+                    W_Uri.GEN_ZEIOFF_MOTO = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GEN_ZEIOFF_MOTO).Dan, .Fld(fldId.GEN_ZEIOFF_MOTO).Retu)
+                    W_Uri.GEN_ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GEN_ZEIOFF_Haifugo).Dan, .Fld(fldId.GEN_ZEIOFF_Haifugo).Retu)
+                    W_Uri.HAIFU_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.HAIFU_KIN).Dan, .Fld(fldId.HAIFU_KIN).Retu)
                     '(TANKA)単価
-                    W_Uri.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Tanka).Dan, .Fld(cMeisaiSpdClmNo.Tanka).Retu)
+                    W_Uri.TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
                     '(KIN)金額
-                    W_Uri.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Kin).Dan, .Fld(cMeisaiSpdClmNo.Kin).Retu)
-                    W_Uri.GAI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.GaiTanka).Dan, .Fld(cMeisaiSpdClmNo.GaiTanka).Retu)
-                    W_Uri.GAI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.GaiKin).Dan, .Fld(cMeisaiSpdClmNo.GaiKin).Retu)
+                    W_Uri.KIN = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
+                    W_Uri.GAI_TANKA = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu)
+                    W_Uri.GAI_KIN = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu)
                     '(BIKOU)備考
-                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Bikou).Dan, .Fld(cMeisaiSpdClmNo.Bikou).Retu).Trim
-                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Bikou2).Dan, .Fld(cMeisaiSpdClmNo.Bikou2).Retu).Trim
+                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu).Trim
+                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu).Trim
                     '(CHECK_MK)チェックマーク
-                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(cMeisaiSpdClmNo.CheckMk).Dan, .Fld(cMeisaiSpdClmNo.CheckMk).Retu) Then
+                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) Then
                         ' The checkbox maps to Ari or Nashi rather than being stored as a Boolean.
                         W_Uri.CHECK_MK = genmKyokaKbn.Ari
                     Else
-                        W_Uri.CHECK_MK = genmKyokaKbn.Nashi
+                        W_Uri.CHECK_MK = genmKyokaKbn.Nasi
                     End If
                     '(UGSF_FL)受注品フラグ
-                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(cMeisaiSpdClmNo.UgsfFl).Dan, .Fld(cMeisaiSpdClmNo.UgsfFl).Retu) Then
+                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.UGSF_FL).Dan, .Fld(fldId.UGSF_FL).Retu) Then
                         W_Uri.UGSF_FL = genmKyokaKbn.Ari
                     Else
-                        W_Uri.UGSF_FL = genmKyokaKbn.Nashi
+                        W_Uri.UGSF_FL = genmKyokaKbn.Nasi
                     End If
                     '(KAZEI_CD)課税CD
-                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.KazeiCd).Dan, .Fld(cMeisaiSpdClmNo.KazeiCd).Retu)
+                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
                     '(KAZEI_RM)課税区分名称
-                    W_Uri.KAZEI_RM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.KazeiRm).Dan, .Fld(cMeisaiSpdClmNo.KazeiRm).Retu)
+                    W_Uri.KAZEI_RM = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu)
                     '(ZEIRIT)税率
-                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Zeiritu).Dan, .Fld(cMeisaiSpdClmNo.Zeiritu).Retu)
+                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
                     '(ZEIOFF)
-                    W_Uri.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Zeioff).Dan, .Fld(cMeisaiSpdClmNo.Zeioff).Retu)
+                    W_Uri.ZEIOFF = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu)
                     '(ZEI)消費税額
-                    W_Uri.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Zei).Dan, .Fld(cMeisaiSpdClmNo.Zei).Retu)
+                    W_Uri.ZEI = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu)
                     ' Normal rows always carry 0 here. Only ReadSpdToList_IkkatuZei fills
                     ' IKKATUZEI.
                     W_Uri.IKKATUZEI = 0
                     '(HIN_SYU_CD)品種CD
-                    W_Uri.HIN_SYU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinSyuCd).Dan, .Fld(cMeisaiSpdClmNo.HinSyuCd).Retu)
+                    W_Uri.HIN_SYU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu)
                     '(HIN_SYU_BNR)品種分類
-                    W_Uri.HIN_SYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinSyuBnr).Dan, .Fld(cMeisaiSpdClmNo.HinSyuBnr).Retu)
+                    W_Uri.HIN_SYU_BNR = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu)
 
                     ' Item attributes come back from grid cells on the same record, not from a
                     ' fresh item lookup.
-                    W_Uri.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinJigyouCd).Dan, .Fld(cMeisaiSpdClmNo.HinJigyouCd).Retu)
-                    W_Uri.Hin_LOT_FL = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinLotFl).Dan, .Fld(cMeisaiSpdClmNo.HinLotFl).Retu)
-                    W_Uri.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinTaniJur).Dan, .Fld(cMeisaiSpdClmNo.HinTaniJur).Retu)
-                    W_Uri.Hin_HIRI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinHiriSur).Dan, .Fld(cMeisaiSpdClmNo.HinHiriSur).Retu)
-                    W_Uri.Hin_ZAIKO_YOUHI = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinZaikoYoukhi).Dan, .Fld(cMeisaiSpdClmNo.HinZaikoYoukhi).Retu)
-                    W_Uri.Hin_GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinGenkaHou).Dan, .Fld(cMeisaiSpdClmNo.HinGenkaHou).Retu)
+                    W_Uri.Hin_JIGYOU_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu)
+                    W_Uri.Hin_LOT_FL = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.Hin_LOT_FL).Dan, .Fld(fldId.Hin_LOT_FL).Retu)
+                    W_Uri.Hin_TANI_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
+                    W_Uri.Hin_HIRI_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.Hin_HIRI_SUR).Dan, .Fld(fldId.Hin_HIRI_SUR).Retu)
+                    W_Uri.Hin_ZAIKO_YOUHI = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu)
+                    W_Uri.Hin_GENKA_HOU = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.Hin_GENKA_HOU).Dan, .Fld(fldId.Hin_GENKA_HOU).Retu)
 
                     ' The unit weight is always taken from the item's value read above, replacing
                     ' any loaded TANI_JUR.
@@ -424,7 +424,7 @@ LABEL_EXIT:
             End If
             With m_SpdInfo
                 For i = 0 To (idxSrc - .DanSuu + 1) Step .DanSuu
-                    ret = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.MeiSeq).Dan, .Fld(cMeisaiSpdClmNo.MeiSeq).Retu)
+                    ret = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.MEI_SEQ).Dan, .Fld(fldId.MEI_SEQ).Retu)
 
                     ' Rows added on screen are rejected here, because this layout can only update
                     ' loaded rows.
@@ -450,24 +450,24 @@ LABEL_EXIT:
                     ' values, including KIN and DelChk.
                     W_Uri = m_UriOld.Bd(idxWk)
 
-                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.HinNm1).Dan, .Fld(cMeisaiSpdClmNo.HinNm1).Retu)
-                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Kikaku).Dan, .Fld(cMeisaiSpdClmNo.Kikaku).Retu)
+                    W_Uri.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
+                    W_Uri.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)
 
                     ' The amount column feeds IKKATUZEI, not KIN, in this layout.
-                    W_Uri.IKKATUZEI = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Kin).Dan, .Fld(cMeisaiSpdClmNo.Kin).Retu)
-                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Zeiritu).Dan, .Fld(cMeisaiSpdClmNo.Zeiritu).Retu)
-                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.KazeiCd).Dan, .Fld(cMeisaiSpdClmNo.KazeiCd).Retu)
-                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Bikou).Dan, .Fld(cMeisaiSpdClmNo.Bikou).Retu)
-                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(cMeisaiSpdClmNo.Bikou2).Dan, .Fld(cMeisaiSpdClmNo.Bikou2).Retu)
-                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(cMeisaiSpdClmNo.CheckMk).Dan, .Fld(cMeisaiSpdClmNo.CheckMk).Retu) Then
+                    W_Uri.IKKATUZEI = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu)
+                    W_Uri.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, i + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu)
+                    W_Uri.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)
+                    W_Uri.BIKOU = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)
+                    W_Uri.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu)
+                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu) Then
                         W_Uri.CHECK_MK = genmKyokaKbn.Ari
                     Else
-                        W_Uri.CHECK_MK = genmKyokaKbn.Nashi
+                        W_Uri.CHECK_MK = genmKyokaKbn.Nasi
                     End If
-                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(cMeisaiSpdClmNo.UgsfFl).Dan, .Fld(cMeisaiSpdClmNo.UgsfFl).Retu) Then
+                    If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.UGSF_FL).Dan, .Fld(fldId.UGSF_FL).Retu) Then
                         W_Uri.UGSF_FL = genmKyokaKbn.Ari
                     Else
-                        W_Uri.UGSF_FL = genmKyokaKbn.Nashi
+                        W_Uri.UGSF_FL = genmKyokaKbn.Nasi
                     End If
 
                     ' Per-row tax is zeroed because the tax amount is held in IKKATUZEI.

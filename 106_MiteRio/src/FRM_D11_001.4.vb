@@ -3,11 +3,6 @@ Partial Public Class FRM_D11_001
 
 #Region "変数"
 
-    '得意先登録.EXEの画面名
-    ''' <summary>
-    ''' Program started by F3 or double-click on the customer code.
-    ''' </summary>
-    Private Const C_TOKMST_EXENAME As String = "FkHb_M32.exe"
 
     '課初期値のキーとして使用する事業コード
 

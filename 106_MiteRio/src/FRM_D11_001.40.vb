@@ -83,12 +83,12 @@ Partial Public Class FRM_D11_001
                             .DenNo_To = txtDenNo.Text
                         End With
                         liRet = m_clsUri.GetDenpyoLst(UriLst, PO_ErrMsg, True)
-                        ' C_ENT_NO means the number is unused, so checking goes on. C_ENT_OK means
+                        ' Inv means the number is unused, so checking goes on. Ok means
                         ' it already exists, and the user must confirm the reuse, with No as the
                         ' default button. Any other result stops the check.
                         Select Case (liRet)
-                            Case FKErr.C_ENT_NO
-                            Case FKErr.C_ENT_OK
+                            Case Com01Def.Com01Err.Inv
+                            Case Com01Def.Com01Err.Ok
                                 If (MessageBox.Show("入力された伝票Noは既に存在していますが、" & vbCrLf & "この伝票Noで新規伝票の登録を続行しますか？" _
                                     , C_GAMEN_NAME _
                                     , MessageBoxButtons.YesNo _
@@ -252,19 +252,19 @@ Partial Public Class FRM_D11_001
                     '商品存在チェック
                     If m_UriNew.Bd(li_i).HIN_CD.Trim <> "" Then
                         liRet = FK02_Search_Hin(m_UriNew.Bd(li_i).HIN_CD, False, FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
-                        If liRet <> FKErr.C_ENT_OK Then
+                        If liRet <> Com01Def.Com01Err.Ok Then
                             PO_ErrRow = JDanOffset + m_SpdInfo.Fld(4).Dan
                             PO_ErrCol = m_SpdInfo.Fld(4).Retu
                             ' Only a not-found result gets a message here. Other results leave
                             ' PO_ErrMsg as FK02_Search_Hin left it.
-                            If (liRet = FKErr.C_ENT_NO) Then
+                            If (liRet = Com01Def.Com01Err.Inv) Then
                                 PO_ErrMsg = "この商品コードは他の端末により割り込み削除されました。"
                             End If
                             Exit Function
                         Else
                             ' A product flagged for purchase expenses is refused on a sales slip
                             ' even though it exists.
-                            If gusrFK02_Hin.SYOKEIHI_FL = CInt(FKDef.genmSyokeihiFl.Syoke) Then
+                            If gusrFK02_Hin.SYOKEIHI_FL = 1 Then
                                 '2020.1.7 仕入経費は入力不可とする
                                 PO_ErrRow = JDanOffset + m_SpdInfo.Fld(4).Dan
                                 PO_ErrCol = m_SpdInfo.Fld(4).Retu
@@ -400,7 +400,7 @@ Partial Public Class FRM_D11_001
 
                     '在庫チェック
                     If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso Trim(m_UriNew.Bd(li_i).SOUKO_CD) <> "" Then
-                        If gunyCHECK_ZAIKO <> FKDef.genmCheck3Type.Off Then
+                        If gunyCHECK_ZAIKO <> FKDef.genmCheck3Type.Nasi Then
                             Select Case Trim(m_UriNew.Bd(li_i).DENKU_CD)
                                 Case "510", "520", "530", "511", "521", "531"
                                     'OK
@@ -414,7 +414,7 @@ Partial Public Class FRM_D11_001
                             If m_UriNew.Bd(li_i).Hin_LOT_FL = FKDef.genmLotFl.Lot Then
                                 liRet = ZaikoCheckLot(m_UriNew.Bd(li_i).SOUKO_CD, m_UriNew.Bd(li_i).SOUKO_RM, m_UriNew.Bd(li_i).HIN_CD, m_UriNew.Bd(li_i).LOT_RENBAN, PO_ErrMsg)
                                 Select Case liRet
-                                    Case FKErr.C_ENT_OK
+                                    Case Com01Def.Com01Err.Ok
                                     ' 100 and 200 are the results that the Warning setting lets
                                     ' the user accept. When the setting is not Warning, they block
                                     ' like any other nonzero result. The message text comes from
@@ -472,7 +472,7 @@ ZAIKO_OK:
                             If m_UriNew.Bd(li_i).Hin_LOT_FL <> FKDef.genmLotFl.Lot OrElse gunyURI_PRIORITY_YUKOZAIKO <> 0 Then
                                 liRet = ZaikoCheck(m_UriNew.Bd(li_i).SOUKO_CD, m_UriNew.Bd(li_i).SOUKO_RM, m_UriNew.Bd(li_i).HIN_CD, PO_ErrMsg)
                                 Select Case liRet
-                                    Case FKErr.C_ENT_OK
+                                    Case Com01Def.Com01Err.Ok
                                     Case 100, 200
                                         If gunyCHECK_ZAIKO = FKDef.genmCheck3Type.Warning Then
                                             PO_ErrRow = JDanOffset + m_SpdInfo.Fld(4).Dan
@@ -708,7 +708,7 @@ ZAIKO_END:
                     Select Case Trim(m_UriNew.Bd(li_i).DENKU_CD)
                         Case "510", "520", "530"
                             '売上原価 <= 金額(売上金額)
-                            If gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.Off AndAlso m_UriNew.Bd(li_i).GEN_ZEIOFF > m_UriNew.Bd(li_i).KIN Then
+                            If gunyCHECK_GENKAWARE <> FKDef.genmCheck3Type.Nasi AndAlso m_UriNew.Bd(li_i).GEN_ZEIOFF > m_UriNew.Bd(li_i).KIN Then
                                 If gunyCHECK_GENKAWARE = FKDef.genmCheck3Type.Warning Then
                                     PO_ErrRow = JDanOffset + m_SpdInfo.Fld(23).Dan
                                     PO_ErrCol = m_SpdInfo.Fld(23).Retu
@@ -767,7 +767,7 @@ ZAIKO_END:
             ' is not Off, and the target's payment flag is Kake or Mae.
             If (m_Seqsk.YSN_T_DAY.Trim <> "" _
                  OrElse m_Seqsk.YSN_R_DAY.Trim <> "") Then
-                If (FK01.gunyCHECK_YOSINGAKU <> FKDef.genmCheck3Type.Off) Then
+                If (FK01.gunyCHECK_YOSINGAKU <> FKDef.genmCheck3Type.Nasi) Then
                     If (m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Kake OrElse
                         m_Target.GENKAKE_FL = FKDef.genmGenKakeFl.Mae) Then
                         Dim sYmd As String = ""
@@ -775,14 +775,14 @@ ZAIKO_END:
                         liRet = GetSaikenInfo(False, typSeqsk)
                         Select Case (liRet)
                             ' No receivables data means there is nothing to check. Any result
-                            ' other than C_ENT_NO or C_ENT_OK stops the check.
-                            Case FKErr.C_ENT_NO
-                            Case FKErr.C_ENT_OK
+                            ' other than Inv or Ok stops the check.
+                            Case Com01Def.Com01Err.Inv
+                            Case Com01Def.Com01Err.Ok
 
                                 ' The Sum setting compares the net receivables total with the
                                 ' limit; any other setting compares the trade receivables. A
                                 ' balance equal to the limit passes.
-                                If FK01.gunyJYU_YOSHIN_CHECK = FKDef.genmJyuYoshinCheck.Sum Then
+                                If FK01.gunyJYU_YOSHIN_CHECK = FKDef.genmKyokaKbn.Ari Then
                                     '与信チェックに合計額を用いる（純売掛債権額）
                                     If typSeqsk.JunUrikkSaiken <= typSeqsk.YsnLimGak Then
                                         '限度額以内: OK
@@ -858,7 +858,7 @@ ZAIKO_END:
             End If
 
 
-            ErrCheck_2 = FKErr.C_ENT_OK
+            ErrCheck_2 = Com01Def.Com01Err.Ok
         Catch ex As Exception
             ' A new StackTrace taken here has this method as frame 0. The message therefore names
             ' this class and ErrCheck_2 after the exception text.

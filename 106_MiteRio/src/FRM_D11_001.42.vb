@@ -376,7 +376,7 @@ Partial Public Class FRM_D11_001
             End If
 
             ' The immediate slip output runs only after an Ok result.
-            If m_nSokudenType <> enmSokudenType.T_NONE Then
+            If m_nSokudenType <> enmSokudenType.None Then
                 Sokuden_NoWait()
             End If
 

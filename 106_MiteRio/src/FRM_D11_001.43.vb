@@ -9,14 +9,8 @@ Partial Public Class FRM_D11_001
   Inherits FRM_COM01_001
 
   ' 納品書 PG情報
-  ''' <summary>
-  ''' The PG ID is the key in the active-program table, and the exe name is combined with
-  ''' gstrExeDirNm to build the launch path.
-  ''' </summary>
-  Private Const C_NHNLST_EXENAME As String = "FkHb_DL11.exe"
 
   ' 海外文書（売上）PG情報
-  Private Const C_GAILST_URI_EXENAME As String = "FkHb_DL43.exe"
 
   ' 処理完了を待たないバックグラウンドPG起動
   Private Sub Sokuden_NoWait()

@@ -577,9 +577,9 @@ Partial Public Class FRM_D11_001
                 txtTokskNm2.Text = ""
                 SetSelectedIndex_CboTaxProcFl(genmTaxProcFl.SeiqSoto) '請求書発行　外税
                 Me.m_Target.Initialize()
-                ' An NG_Mishiyo_Denpyo result clears the screen without a message; any other
+                ' An Inv result clears the screen without a message; any other
                 ' failure shows strErrMsg.
-                If iRet <> Com01Def.Com01Err.NG_Mishiyo_Denpyo Then
+                If iRet <> Com01Def.Com01Err.Inv Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
             End If

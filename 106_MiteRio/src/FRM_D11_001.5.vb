@@ -213,7 +213,7 @@ Partial Public Class FRM_D11_001
                 ' box checked. Separate tax adds ZEI, any other mode adds IKKATUZEI, and ZEIOFF is
                 ' added either way. An empty g_TotalByZeirit adds nothing.
                 For cnt = 0 To g_TotalByZeirit.Count - 1
-                    If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Betu Then
+                    If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
                         usrSaiken.UrikkZan += g_TotalByZeirit(cnt).ZEI + g_TotalByZeirit(cnt).ZEIOFF
 
                     Else
@@ -238,7 +238,7 @@ Partial Public Class FRM_D11_001
                 ' Same rule for advance-received slips, applied to MukeZan instead, so one slip
                 ' never adds its tax to both balances.
                 For cnt = 0 To g_TotalByZeirit.Count - 1
-                    If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.Betu Then
+                    If m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.DenMeisaiSoto Then
                         usrSaiken.MukeZan += g_TotalByZeirit(cnt).ZEI + g_TotalByZeirit(cnt).ZEIOFF
 
                     Else

@@ -13,7 +13,6 @@ Imports FK01
 Partial Public Class FRM_D11_001
     Inherits FRM_COM01_001
 
-    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 
 #Region "(partial)Event"
 
@@ -51,7 +50,7 @@ Partial Public Class FRM_D11_001
             ' Finally block always enables it again.
             Me.Enabled = False
             '伝票区分コンボセット
-            If FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, errmsg, RXHM07_ComboMode.ValueAbs, "(C06.GENKAKE_FL IN (" & CInt(m_Target.GENKAKE_FL) & ", " & RXHM07_ComboMode.Notset & "))", False) < 0 Then
+            If FK07_SetDenkuLst("5", m_Denku, cboEditor_Denku, errmsg, genmSiyoKbn.SiyoOn, "(C06.GENKAKE_FL IN (" & CInt(m_Target.GENKAKE_FL) & ", " & CInt(genmGenKakeFl.None) & "))", False) < 0 Then
                 Exit Try
             End If
             '伝票区分再セット

@@ -12,7 +12,6 @@ Partial Public Class FRM_D11_001
 
 #Region "変数・定数定義"
 
-    Private Const C_HINMST_EXENAME As String = "FkHb_M52.exe"
 
 #End Region
 
@@ -42,11 +41,11 @@ Partial Public Class FRM_D11_001
             Select Case e.KeyCode
                 Case Keys.F3
                     Select Case CInt(txtEditorStr_Cd.Tag)
-                        Case m_SpdInfo.PUB_KEY_HIN
+                        Case fldId.HIN_CD
                             ' F3 opens the product master only for a non-blank code and a
                             ' permitted user. Otherwise the key is left unhandled and goes on to
                             ' FncItiranKeyDown.
-                            If txtEditorStr_Cd.Text.Trim <> DS_BLANK Then
+                            If txtEditorStr_Cd.Text.Trim <> "" Then
 
                                 '商品マスタ起動
                                 If FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) Then
@@ -55,15 +54,15 @@ Partial Public Class FRM_D11_001
                                 End If
                             End If
 
-                        Case m_SpdInfo.LOT_NO
-                            With m_SpdInfo.Fld(m_SpdInfo.LOT_USE_FLAG)
+                        Case fldId.LOT_NO
+                            With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                                 If GetCellValue_Integer(spd1_Main, lngRowMin + .Dan, .Retu) = 1 Then
                                     Dim udtLotSel As FK13Lot.gtypFK13SelLot = Nothing
                                     e.Handled = True
                                     ' F3 and F4 open the same lot box but differ in the fourth
                                     ' argument.
                                     nRtn = ShowLotZaikoBox(lngRowMin, bCanInput, udtLotSel, True, True)
-                                    If bCanInput AndAlso nRtn = DS_OK Then
+                                    If bCanInput AndAlso nRtn = Com01Def.Com01Err.Ok Then
                                         m_MeisaiInput_LotNo = udtLotSel
                                         With txtEditorStr_Cd
                                             .Text = m_MeisaiInput_LotNo.LOT_NO
@@ -77,28 +76,28 @@ Partial Public Class FRM_D11_001
                     End Select
                 Case Keys.F4, Keys.Space
                     Select Case CInt(txtEditorStr_Cd.Tag)
-                        Case m_SpdInfo.TAN_JLINE_NO
+                        Case fldId.JYU_NO
                             e.Handled = True
                             ' The dialog is limited to the current customer, the selected
                             ' currency, this order number and m_Target.JDATA_NO. Detail access is
                             ' passed only when the user has both the use and the view right.
                             nRtn = FK03JyuMei.ShowSansyo(Me, m_Toksk.CD, True,
-                                                         FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.SyukkaZumiKaijyoMiomit, FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.CheckOff,
+                                                         FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.Mi, FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.CheckOff,
                                                          cboTuka.SelectedItem.Text, udtSansyoInfo, FK01.FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp), "", False, False,
                                                          txtJyuNo.Text, m_Target.JDATA_NO)
                             ' This brings this form back to the top after the order-line dialog
                             ' closes, whatever the user chose.
                             FK01.FK01_FncToTopGamen(Me.Handle, "")
-                            If nRtn = DS_OK Then
+                            If nRtn = Com01Def.Com01Err.Ok Then
                                 nRtn = SearchJMeiSeq_In_SpdRows(udtSansyoInfo.JDATA_NO, udtSansyoInfo.JMEI_SEQ, lngRowMin)
                                 ' The chosen order line is checked against the rows already in the
-                                ' grid. Only a 15 or DS_OK result goes on to the re-read.
-                                If nRtn = 15 Or nRtn = DS_OK Then
+                                ' grid. Only a 15 or Com01Def.Com01Err.Ok result goes on to the re-read.
+                                If nRtn = 15 Or nRtn = Com01Def.Com01Err.Ok Then
                                     ' The order line is read again before it is used. On failure
                                     ' the held line is reset, and a 15 result replaces sMsg with
                                     ' the fixed message asking for a new search.
                                     nRtn = Read_D07_JYU_BD_Misyukka(udtSansyoInfo.JDATA_NO, udtSansyoInfo.JMEI_SEQ, m_MeisaiInput_JLineNo, sMsg)
-                                    If nRtn = DS_OK Then
+                                    If nRtn = Com01Def.Com01Err.Ok Then
                                         With txtEditorStr_Cd
                                             .Text = m_MeisaiInput_JLineNo.Hd_JYU_NO
                                             .Modified = True
@@ -115,12 +114,12 @@ Partial Public Class FRM_D11_001
                                     End If
                                 Else
                                     m_MeisaiInput_JLineNo.Initialize()
-                                    If nRtn = DS_OK Then
+                                    If nRtn = Com01Def.Com01Err.Ok Then
                                         MessageBox.Show("選択された受注行Noは既に他の行で入力済みのため、指定できません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                     End If
                                 End If
                             End If
-                        Case m_SpdInfo.PUB_KEY_HIN
+                        Case fldId.HIN_CD
                             If Not txtEditorStr_Cd.ReadOnly Then
 
                                 e.Handled = True
@@ -139,7 +138,7 @@ Partial Public Class FRM_D11_001
                                     FK02.gusrFK02_HinCdTop = strSaveText
                                     nRtn = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02siyokbn.SiyoOn, udtInitJoken.TokskCd, "", udtInitJoken.JigyouCd, 0, 0, 0,
                                                                 "", 0, 0, 1, 3)
-                                    If nRtn = DS_OK Then
+                                    If nRtn = Com01Def.Com01Err.Ok Then
                                         m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                         With txtEditorStr_Cd
                                             .Text = FK02.gusrFK02_Hin.HIN_CD
@@ -152,7 +151,7 @@ Partial Public Class FRM_D11_001
                                     FK02.gusrFK02_HinCdTop = strSaveText
                                     nRtn = FK02.FK02_SearchMulti_Hin(FK02siyokbn.SiyoOn, udtInitJoken.TokskCd, "", udtInitJoken.JigyouCd, 0, 0, 0, "",
                                                                 0, 0, 1, 3)
-                                    If nRtn = DS_OK Then
+                                    If nRtn = Com01Def.Com01Err.Ok Then
                                         ' Layout stays suspended for the whole multi-row insert.
                                         ' The Finally block resumes it again inside its own Try,
                                         ' so an exception midway never leaves the grid suspended.
@@ -178,8 +177,8 @@ Partial Public Class FRM_D11_001
                                     End If
                                 End If
                             End If
-                        Case m_SpdInfo.PUB_KEY_SOUKO
-                            With m_SpdInfo.Fld(m_SpdInfo.LOT_USE_FLAG)
+                        Case fldId.SOUKO_CD
+                            With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                                 If GetCellValue_Integer(spd1_Main, lngRowMin + .Dan, .Retu) = 1 Then
                                     '仮工程分において、ロット管理がTrueならポップアップから倉庫を入力させる（倉庫を一意にする為）
                                     If Not txtEditorStr_Cd.ReadOnly Then
@@ -189,7 +188,7 @@ Partial Public Class FRM_D11_001
                                         ' Enter lookup below passes an empty office code instead.
                                         nRtn = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
 
-                                        If nRtn = DS_OK Then
+                                        If nRtn = Com01Def.Com01Err.Ok Then
                                             With m_MeisaiInput_Souko
                                                 .Initialize()
                                                 .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
@@ -208,7 +207,7 @@ Partial Public Class FRM_D11_001
                                     Dim udtSelData As FK13.gtypFK13SelData = Nothing
                                     e.Handled = True
                                     nRtn = ShowZaikoBox(lngRowMin, bCanInput, udtSelData)
-                                    If bCanInput AndAlso nRtn = DS_OK Then
+                                    If bCanInput AndAlso nRtn = Com01Def.Com01Err.Ok Then
                                         m_MeisaiInput_Souko = udtSelData
                                         With txtEditorStr_Cd
                                             .Text = m_MeisaiInput_Souko.SOUKO_CD
@@ -222,7 +221,7 @@ Partial Public Class FRM_D11_001
                                         ' e.Handled stays False on this Space path, so
                                         ' FncItiranKeyDown still runs after the popup.
                                         nRtn = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
-                                        If nRtn = DS_OK Then
+                                        If nRtn = Com01Def.Com01Err.Ok Then
                                             With m_MeisaiInput_Souko
                                                 .Initialize()
                                                 .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
@@ -240,14 +239,14 @@ Partial Public Class FRM_D11_001
                                     End If
                                 End If
                             End With
-                        Case m_SpdInfo.LOT_NO
-                            With m_SpdInfo.Fld(m_SpdInfo.LOT_USE_FLAG)
+                        Case fldId.LOT_NO
+                            With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                                 If GetCellValue_Integer(spd1_Main, lngRowMin + .Dan, .Retu) = 1 Then
                                     '仮工程分において、ロット管理がTrueならポップアップからロット№を入力させる
                                     Dim udtLotSel As FK13Lot.gtypFK13SelLot = Nothing
                                     e.Handled = True
                                     nRtn = ShowLotZaikoBox(lngRowMin, bCanInput, udtLotSel, False, True)
-                                    If bCanInput AndAlso nRtn = DS_OK Then
+                                    If bCanInput AndAlso nRtn = Com01Def.Com01Err.Ok Then
                                         m_MeisaiInput_LotNo = udtLotSel
                                         With txtEditorStr_Cd
                                             .Text = m_MeisaiInput_LotNo.LOT_NO
@@ -264,10 +263,10 @@ Partial Public Class FRM_D11_001
 
                 Case Keys.Delete, Keys.Back
                     Select Case CInt(txtEditorStr_Cd.Tag)
-                        Case m_SpdInfo.TAN_JLINE_NO
+                        Case fldId.JYU_NO
                             ' The order-line field is cleared only when it holds text, so Delete
                             ' on an empty box falls through to FncItiranKeyDown.
-                            If txtEditorStr_Cd.Text <> DS_BLANK Then
+                            If txtEditorStr_Cd.Text <> "" Then
                                 e.Handled = True
                                 m_MeisaiInput_JLineNo.Initialize()
                                 With txtEditorStr_Cd
@@ -277,7 +276,7 @@ Partial Public Class FRM_D11_001
                                 CellUpdateFromEditor()
                                 txtEditorStr_Cd.Modified = False
                             End If
-                        Case m_SpdInfo.LOT_NO
+                        Case fldId.LOT_NO
                             ' The lot field is always handled, even when already empty, and the
                             ' held lot record is reset with it.
                             e.Handled = True
@@ -292,14 +291,14 @@ Partial Public Class FRM_D11_001
                 Case Keys.Enter
                     If Not txtEditorStr_Cd.ReadOnly Then
                         Select Case CInt(txtEditorStr_Cd.Tag)
-                            Case m_SpdInfo.PUB_KEY_HIN
+                            Case fldId.HIN_CD
                                 ' A typed code is looked up exactly, with no customer or office
                                 ' filter, unlike the F4 and Space popups.
-                                If txtEditorStr_Cd.Modified AndAlso Not txtEditorStr_Cd.Text = DS_BLANK Then
+                                If txtEditorStr_Cd.Modified AndAlso Not txtEditorStr_Cd.Text = "" Then
                                     '商品コード検索
                                     nRtn = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02siyokbn.SiyoOn, "", "", "", 0, 0, 0,
                                                                 "", 0, 0, 0, 0)
-                                    If nRtn = DS_OK Then
+                                    If nRtn = Com01Def.Com01Err.Ok Then
                                         m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                         With txtEditorStr_Cd
                                             .Text = FK02.gusrFK02_Hin.HIN_CD
@@ -315,7 +314,7 @@ Partial Public Class FRM_D11_001
                                         m_MeisaiInput_Hin.Initialize()
                                     End If
                                 End If
-                                If txtEditorStr_Cd.Text = DS_BLANK Then
+                                If txtEditorStr_Cd.Text = "" Then
                                     e.Handled = True
                                     udtInitJoken.Initialize()
                                     Select Case FK01.gunyKNSK_INIT_URI_HIN
@@ -330,7 +329,7 @@ Partial Public Class FRM_D11_001
                                     FK02.gusrFK02_HinCdTop = strSaveText
                                     nRtn = FK02.FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02siyokbn.SiyoOn, udtInitJoken.TokskCd, "", udtInitJoken.JigyouCd, 0, 0, 0,
                                                                 "", 0, 0, 1, 3)
-                                    If nRtn = DS_OK Then
+                                    If nRtn = Com01Def.Com01Err.Ok Then
                                         m_MeisaiInput_Hin = FK02.gusrFK02_Hin
                                         With txtEditorStr_Cd
                                             .Text = FK02.gusrFK02_Hin.HIN_CD
@@ -341,13 +340,13 @@ Partial Public Class FRM_D11_001
                                     End If
                                 End If
 
-                            Case m_SpdInfo.PUB_KEY_SOUKO
+                            Case fldId.SOUKO_CD
                                 '倉庫コード検索
-                                If txtEditorStr_Cd.Modified AndAlso Not txtEditorStr_Cd.Text = DS_BLANK Then
+                                If txtEditorStr_Cd.Modified AndAlso Not txtEditorStr_Cd.Text = "" Then
                                     ' The exact lookup runs only on a changed, non-blank code. An
                                     ' unchanged or blank code on Enter does nothing here.
                                     nRtn = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False, FK02siyokbn.SiyoOn, "", -1)
-                                    If nRtn = DS_OK Then
+                                    If nRtn = Com01Def.Com01Err.Ok Then
                                         With m_MeisaiInput_Souko
                                             .Initialize()
                                             .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim
@@ -388,7 +387,7 @@ Partial Public Class FRM_D11_001
             End Try
             ' Any message collected in sMsg is shown once the handler ends, whether it came from
             ' the catch or from a lookup.
-            If sMsg <> DS_BLANK Then
+            If sMsg <> "" Then
                 MessageBox.Show(sMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
@@ -412,9 +411,9 @@ Partial Public Class FRM_D11_001
         Dim lngRowMin As Integer
         Dim bCanInput As Boolean
         Dim lngRow As Integer, lngCol As Integer
-        Dim strSaveText1 As String = DS_BLANK
-        Dim strSaveText2 As String = DS_BLANK
-        Dim strSaveTextHbn As String = DS_BLANK
+        Dim strSaveText1 As String = ""
+        Dim strSaveText2 As String = ""
+        Dim strSaveTextHbn As String = ""
 
         Try
             lngRowMin = m_curRow - m_curRow Mod m_SpdInfo.DanSuu '明細先頭行
@@ -426,11 +425,11 @@ Partial Public Class FRM_D11_001
 
                 Case Keys.F4
                     Select Case CInt(txtEditorStr_Nm.Tag)
-                        Case m_SpdInfo.HIN_NAME
+                        Case fldId.HIN_NM1
                             '摘要から検索
-                            If GetCellValue_String(spd1_Main, lngRowMin + m_SpdInfo.Fld(m_SpdInfo.URIKBN).Dan, m_SpdInfo.Fld(m_SpdInfo.URIKBN).Retu) = "590" Then
+                            If GetCellValue_String(spd1_Main, lngRowMin + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu) = "590" Then
 
-                                If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, True) = DS_OK Then
+                                If FK02.FK02_Search_Tekiyou(txtTekiCd.Text, True) = Com01Def.Com01Err.Ok Then
                                     '摘要項目入力時の処理
                                     If txtTekiCd.Text <> gusrFK02_Tekiyou.TEKI_CD Then
                                         Call ChangeKosinBtnStateToCanUse()
@@ -441,7 +440,7 @@ Partial Public Class FRM_D11_001
 
                                         ' The product name cell gets both remark name parts joined
                                         ' with no separator.
-                                        Call SetCellValue_String(spd1_Main, lngRowMin + m_SpdInfo.Fld(m_SpdInfo.HIN_NAME).Dan, m_SpdInfo.Fld(m_SpdInfo.HIN_NAME).Retu, .TEKI_NM1 & .TEKI_NM2, True)
+                                        Call SetCellValue_String(spd1_Main, lngRowMin + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, .TEKI_NM1 & .TEKI_NM2, True)
                                     End With
 
                                 End If
@@ -478,11 +477,11 @@ Partial Public Class FRM_D11_001
                         ' detail starting at row 4 read row 2 plus the field's Dan.
                         If lngRowMin >= m_SpdInfo.DanSuu Then
                             Select Case CInt(txtEditorStr_Nm.Tag)
-                                Case m_SpdInfo.HIN_NAME  '品名1には名称をコピー
+                                Case fldId.HIN_NM1  '品名1には名称をコピー
                                     e.Handled = True
                                     ' Reads the same field in the detail above and writes it
                                     ' through the editor so the usual cell update runs.
-                                    strSaveText1 = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(m_SpdInfo.HIN_NAME).Dan, m_SpdInfo.Fld(m_SpdInfo.HIN_NAME).Retu)
+                                    strSaveText1 = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu)
                                     With txtEditorStr_Nm
                                         .Text = strSaveText1
                                         .Modified = True
@@ -490,9 +489,9 @@ Partial Public Class FRM_D11_001
                                     CellUpdateFromEditor()
                                     txtEditorStr_Nm.Modified = False
 
-                                Case m_SpdInfo.HIN_NAME2 '品名2には名称２をコピー
+                                Case fldId.KIKAKU '規格には名称２をコピー
                                     e.Handled = True
-                                    strSaveText2 = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(m_SpdInfo.HIN_NAME2).Dan, m_SpdInfo.Fld(m_SpdInfo.HIN_NAME2).Retu)
+                                    strSaveText2 = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.KIKAKU).Dan, m_SpdInfo.Fld(fldId.KIKAKU).Retu)
                                     With txtEditorStr_Nm
                                         .Text = strSaveText2
                                         .Modified = True
@@ -500,9 +499,9 @@ Partial Public Class FRM_D11_001
                                     CellUpdateFromEditor()
                                     txtEditorStr_Nm.Modified = False
 
-                                Case m_SpdInfo.BIKO
+                                Case fldId.BIKOU
                                     e.Handled = True
-                                    strSaveTextHbn = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(m_SpdInfo.BIKO).Dan, m_SpdInfo.Fld(m_SpdInfo.BIKO).Retu)
+                                    strSaveTextHbn = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu)
                                     With txtEditorStr_Nm
                                         .Text = strSaveTextHbn
                                         .Modified = True
@@ -510,9 +509,9 @@ Partial Public Class FRM_D11_001
                                     CellUpdateFromEditor()
                                     txtEditorStr_Nm.Modified = False
 
-                                Case m_SpdInfo.PUB_KEY_BIKOU
+                                Case fldId.BIKOU2
                                     e.Handled = True
-                                    strSaveTextHbn = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(m_SpdInfo.PUB_KEY_BIKOU).Dan, m_SpdInfo.Fld(m_SpdInfo.PUB_KEY_BIKOU).Retu)
+                                    strSaveTextHbn = GetCellValue_String(spd1_Main, lngRowMin - m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.BIKOU2).Dan, m_SpdInfo.Fld(fldId.BIKOU2).Retu)
                                     With txtEditorStr_Nm
                                         .Text = strSaveTextHbn
                                         .Modified = True
@@ -534,7 +533,7 @@ Partial Public Class FRM_D11_001
             Dim sf As StackFrame = st.GetFrame(0)
             sMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
         Finally
-            If sMsg <> DS_BLANK Then
+            If sMsg <> "" Then
                 MessageBox.Show(sMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
@@ -545,7 +544,7 @@ Partial Public Class FRM_D11_001
 
         Try
             Select Case CInt(txtEditorStr_Nm.Tag)
-                Case m_SpdInfo.SIIRE_ZEIKBN '仕金額・仕入区分
+                Case fldId.G_TANKA_FL '原単価区分
                     ' e.Result is the text as it would be after the edit. Anything but exactly "P"
                     ' or "K" is refused, including lowercase, two letters and an empty box, so
                     ' typing cannot clear this field.
@@ -554,7 +553,7 @@ Partial Public Class FRM_D11_001
                         Case Else
                             e.Cancel = True
                     End Select
-                Case m_SpdInfo.CMB_SYOHIZEI '消費税
+                Case fldId.TANKA_FL '単価区分
                     ' Only "P", "C" or "K" survive. An edit that would leave the box empty is
                     ' cancelled too.
                     Select Case e.Result
@@ -571,7 +570,7 @@ Partial Public Class FRM_D11_001
             Dim sf As StackFrame = st.GetFrame(0)
             sMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
         Finally
-            If sMsg <> DS_BLANK Then
+            If sMsg <> "" Then
                 MessageBox.Show(sMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try

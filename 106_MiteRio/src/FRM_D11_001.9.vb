@@ -84,9 +84,9 @@ Partial Public Class FRM_D11_001
                                 ' key.
                                 e.Handled = True
                                 With m_SpdInfo
-                                    curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_DENKU_BUNrui).Dan, .Fld(_DENKU_BUNrui).Retu)
+                                    curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                     curDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, curDenKu)
-                                    curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_HINMEI).Dan, .Fld(_HINMEI).Retu)
+                                    curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                                     fl_UriTnk = SpdComm.GetCellValue_Decimal(spd1_Main, DanTop + .Fld(16).Dan, .Fld(16).Retu)
                                     curTankaKakuteiFl = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(13).Dan, .Fld(13).Retu)
                                     Cost_Lot = SpdComm.GetCellValue_Decimal(spd1_Main, DanTop + .Fld(17).Dan, .Fld(17).Retu)
@@ -124,9 +124,9 @@ Partial Public Class FRM_D11_001
                             If txtEditorNum.SideButtons(0).Visible Then
                                 e.Handled = True
                                 With m_SpdInfo
-                                    curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_DENKU_BUNrui).Dan, .Fld(_DENKU_BUNrui).Retu)
+                                    curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                     curDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, curDenKu)
-                                    curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_HINMEI).Dan, .Fld(_HINMEI).Retu)
+                                    curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                                     fl_UriTnk = SpdComm.GetCellValue_Decimal(spd1_Main, DanTop + .Fld(16).Dan, .Fld(16).Retu)
                                     curTankaKakuteiFl = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(13).Dan, .Fld(13).Retu)
                                     Cost_Lot = SpdComm.GetCellValue_Decimal(spd1_Main, DanTop + .Fld(17).Dan, .Fld(17).Retu)
@@ -162,9 +162,9 @@ Partial Public Class FRM_D11_001
                         Case 24
                             e.Handled = True
                             With m_SpdInfo
-                                curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_DENKU_BUNrui).Dan, .Fld(_DENKU_BUNrui).Retu)
+                                curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 curDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, curDenKu)
-                                curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_HINMEI).Dan, .Fld(_HINMEI).Retu)
+                                curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                             End With
                             If FK18Uri.ShowSansyo(Me, m_Toksk.CD.Trim(), _
                                                   curHinmei, m_Target.TUKA_CD, curTanka, curTankaKakuteiFl) = 0 Then
@@ -189,9 +189,9 @@ Partial Public Class FRM_D11_001
                         Case 20
                             e.Handled = True
                             With m_SpdInfo
-                                curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_DENKU_BUNrui).Dan, .Fld(_DENKU_BUNrui).Retu)
+                                curDenKu = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                                 curDenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, curDenKu)
-                                curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(_HINMEI).Dan, .Fld(_HINMEI).Retu)
+                                curHinmei = SpdComm.GetCellValue_String(spd1_Main, DanTop + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
                             End With
                             ' Tag 20 receives its result in curGaiTanka, which starts at 0, rather
                             ' than in curTanka.
@@ -250,14 +250,14 @@ Partial Public Class FRM_D11_001
         ' iXxxx receives the field index for the clicked cell, and iCol receives its column.
         SpdComm2.GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, iXxxx, iCol)
         Select Case iXxxx
-            Case _DEL_CHK
+            Case fldId.DelChk
                 SpdInput_On_DelChk(iCol)
                 ' Each button action here makes the update button usable.
                 Call ChangeKosinBtnStateToCanUse()
-            Case _ONLINE
+            Case fldId.UGSF_FL
                 '共通　伝票情報一覧　処理確定行ボタン
                 Call ChangeKosinBtnStateToCanUse()
-            Case _COMENT_INP
+            Case fldId.CHECK_MK
                 '共通　伝票情報一覧　コメントボタン
                 Call ChangeKosinBtnStateToCanUse()
         End Select
@@ -355,7 +355,7 @@ Partial Public Class FRM_D11_001
             ' The editor is hidden after renumbering and reopened on the new record's HINMEI
             ' field.
             HideEditor(True)
-            ShowEditor(curTopRow + m_SpdInfo.Fld(_HINMEI).Dan, m_SpdInfo.Fld(_HINMEI).Retu, True, False)
+            ShowEditor(curTopRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, True, False)
             ' RefreshTotal is called with -1 after the insert.
             RefreshTotal(-1)
 

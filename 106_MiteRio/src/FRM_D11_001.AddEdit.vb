@@ -341,99 +341,100 @@ Partial Public Class FRM_D11_001
 
             Case Else
                 Dim intCol As Integer
+                Dim intFirstRow As Integer
                 ' PI_Row and PI_Col are used only in this branch, to map the grid cell to its
                 ' field index. For header controls they keep their default of -1.
-                Call GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intCol)
+                Call GetSpdFldIdx(m_SpdInfo, PI_Row, PI_Col, intCol, intFirstRow)
                 Select Case intCol
-                    Case C_SPDCOL_DelFl
+                    Case fldId.DelChk
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
-                    Case C_SPDCOL_JYU_NO
+                    Case fldId.JYU_NO
                         lblSetumei.Text = "【(明細)受注No＆受注行No】明細ごとに異なる受注伝票からのリレー入力を行う場合に入力します。F4(space)=受注明細検索画面"
-                    Case C_SPDCOL_DENKU_CD
+                    Case fldId.DENKU_RM
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    Case C_SPDCOL_SYOHIN_CD
+                    Case fldId.HIN_CD
                         lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
-                    Case C_SPDCOL_HINMEI
+                    Case fldId.HIN_NM1
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
-                    Case C_SPDCOL_KIKAKU_NM
+                    Case fldId.KIKAKU
                         lblSetumei.Text = "【" & gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & gstrKIKAKU_TITLE & "が自動設定されます"
-                    Case C_SPDCOL_SOUKO_CD, C_SPDCOL_SOUKO_NM
+                    Case fldId.SOUKO_CD, fldId.SOUKO_RM
                         ' With the warehouse feature off, the text stays empty from the clear
                         ' above.
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます。 F4=倉庫別在庫一覧、space=倉庫参照"
                         End If
-                    Case C_SPDCOL_LOT_NO
+                    Case fldId.LOT_NO
                         lblSetumei.Text = "【LOTNo】ロット管理商品の場合に入力します。F4(space)=ﾛｯﾄ別在庫一覧、F3=ﾛｯﾄ別在庫一覧（在庫数量0以下の過去履歴用）"
-                    Case C_SPDCOL_LOT_RENBAN
+                    Case fldId.LOT_RENBAN
                         lblSetumei.Text = "【LOT連番】LOTNo入力時に自動表示されます"
-                    Case C_SPDCOL_BEST_BEFORE
+                    Case fldId.SELL_BY_YMD
                         lblSetumei.Text = "【賞味期限】LOTNo入力時に自動表示されます"
-                    Case C_SPDCOL_IRISU_CASE
+                    Case fldId.IRI_SUR
                         ' With the case-count feature off, the label stays empty.
                         If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【入数】商品コード入力時にマスタの標準入数が自動設定されます"
                         End If
-                    Case C_SPDCOL_CASE_SUU
+                    Case fldId.CASE_SUR
                         lblSetumei.Text = "【ケース数】商品コード入力時に1が自動設定されます。単価区分が「Ｃ」の場合は金額がケース数に応じて計算されます"
-                    Case C_SPDCOL_GenTankaKbnDsp
+                    Case fldId.G_TANKA_FL
                         lblSetumei.Text = "【原単価区分】P=数量×単価、K=重量×単価のいずれかを指定できます。この指定に応じて売上金額が自動計算されます"
-                    Case C_SPDCOL_TANKA_KBN
+                    Case fldId.TANKA_FL
                         lblSetumei.Text = "【単価区分】P=数量×単価、C=ケース×単価、K=重量×単価のいずれかを指定できます。この指定に応じて売上金額が自動計算されます"
-                    Case C_SPDCOL_JYU_RYO
+                    Case fldId.JUR
                         lblSetumei.Text = "【売上重量】単価区分または原単価区分が「Ｋ」の場合は金額および原価が重量に応じて計算されます"
-                    Case C_SPDCOL_JYU_TANI
+                    Case fldId.JUR_TANI_NM
                         lblSetumei.Text = "【重量単位】商品コード入力時にマスタの重量単位が自動表示されます"
-                    Case C_SPDCOL_JYU_SUU
+                    Case fldId.SUR
                         lblSetumei.Text = "【売上数量】単価区分または原単価区分が「Ｐ」の場合は金額および原価が数量に応じて計算されます"
-                    Case C_SPDCOL_TANI_NM, C_SPDCOL_TANI_CD
+                    Case fldId.TANI_NM
                         lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
-                    Case C_SPDCOL_GenZaiTanka
+                    Case fldId.GENTANKA
                         lblSetumei.Text = "【売上原単価】商品コード入力時にマスタの原価計算法に応じて自動設定されます"
-                    Case C_SPDCOL_GenZaiGak
+                    Case fldId.GEN_ZEIOFF_MOTO
                         lblSetumei.Text = "【売上原価】自動的に計算されますので基本的には入力不要です"
-                    Case C_SPDCOL_TANKA, C_SPDCOL_TANKA_DSP
+                    Case fldId.TANKA
                         lblSetumei.Text = "【売上単価】商品コード入力時に運用設定や得意先の単価種類などに応じて自動設定されます。F3=売上単価履歴、F4(space)=売上単価計算"
                         ' Customers flagged Soto get an extra line saying that this field is
                         ' derived from the rate.
                         If m_Toksk.GAIKOKU_FL = genmGaikokuFl.Soto Then
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は入力できません。「外貨単価×レート」が表示されます"
                         End If
-                    Case C_SPDCOL_KINGAKU
+                    Case fldId.KIN
                         lblSetumei.Text = "【売上金額】自動的に計算されますので基本的には入力不要です"
                         If m_Toksk.GAIKOKU_FL = genmGaikokuFl.Soto Then
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は入力できません。「外貨金額×レート」が表示されます"
                         End If
-                    Case C_SPDCOL_GaikaTanka
+                    Case fldId.GAI_TANKA
                         lblSetumei.Text = "【外貨単価】外貨の場合に登録済みの通貨別単価が自動設定されます。得意先別単価が登録されている場合は得意先別単価が優先されます。通貨がJPYの場合は入力できません。F3=売上単価履歴、F4(space)=売上単価計算"
-                    Case C_SPDCOL_GaikaGaku
+                    Case fldId.GAI_KIN
                         lblSetumei.Text = "【外貨金額】外貨単価をもとに自動的に計算されます。通貨がJPYの場合は入力できません"
-                    Case C_SPDCOL_BIKOU_NM1
+                    Case fldId.BIKOU
                         lblSetumei.Text = "【備考１】この明細に関するコメント等を入力します"
-                    Case C_SPDCOL_BIKOU_NM2
+                    Case fldId.BIKOU2
                         lblSetumei.Text = "【備考２】この明細に関するコメント等を入力します"
-                    Case C_SPDCOL_TyekMark
+                    Case fldId.CHECK_MK
                         lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
-                    Case C_SPDCOL_GenZaiKeisanFl
+                    Case fldId.UGSF_FL
                         lblSetumei.Text = "【売上原価再計算不要フラグ】チェックＯＮの場合、当該明細行は売上原価再計算の対象外となります。"
-                    Case C_SPDCOL_ZENAME_ZEI_CD, C_SPDCOL_ZEI_CD
+                    Case fldId.KAZEI_RM
                         lblSetumei.Text = "【課税区分】商品コード入力時にマスタの売上用課税区分が自動設定されます"
-                    Case C_SPDCOL_Haifugogaka
+                    Case fldId.GEN_ZEIOFF_Haifugo
                         lblSetumei.Text = "【配賦後原価】売上金額と配賦金額の合計です"
-                    Case C_SPDCOL_HaifuKingaku
+                    Case fldId.HAIFU_KIN
                         lblSetumei.Text = "【配賦金額】輸出入経費入力から配賦された金額の合計です"
                 End Select
 
                 ' This runs after the Select, so a display setting that is off blanks text the
                 ' Select already set.
-                If intCol = C_SPDCOL_JYU_RYO OrElse _
-               intCol = C_SPDCOL_JYU_TANI Then
+                If intCol = fldId.JUR OrElse _
+               intCol = fldId.JUR_TANI_NM Then
                     ' With Hyoji_ItemValue(12) off, the help for the weight and weight-unit
                     ' columns is blanked.
                     lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(12), "", lblSetumei.Text)
 
-                ElseIf intCol = C_SPDCOL_GenZaiTanka OrElse _
-               intCol = C_SPDCOL_GenZaiGak Then
+                ElseIf intCol = fldId.GENTANKA OrElse _
+               intCol = fldId.GEN_ZEIOFF_MOTO Then
                     ' With Hyoji_ItemValue(9) off, the help for the cost unit-price and
                     ' cost-amount columns is blanked.
                     lblSetumei.Text = If(Not g_Settei.Hyoji_ItemValue(9), "", lblSetumei.Text)
@@ -513,7 +514,7 @@ Partial Public Class FRM_D11_001
                     ctlSetFocus.Focus()
                 Else
 
-                    Call SetFocusToNextControl(Me, pnlKey)
+                    Call SetFocusToNextControl(Me, pnlKey, True, True, True)
                 End If
                 ctlSetFocus = Nothing
 

@@ -54,6 +54,7 @@ Partial Public Class FRM_D11_001
     Friend WithEvents lblGokeiGaika_Title As Label
 
     Private Const C_GAMEN_NAME As String = "売上入力"
+    Private Const C_MODULE_NAME As String = "FRM_D11_001"
 
     '売上伝票のスプレッドの貸借行(2行)
     Private Const C_SPD_DANSUU_ONELINE As Integer = 2

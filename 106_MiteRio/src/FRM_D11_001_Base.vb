@@ -281,7 +281,7 @@ Partial Public Class FRM_D11_001
                             .RowDel = False
                             .RowMov = False
                         End With
-                        If gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.Sime Then
+                        If gunyUSE_ZEIDENPYU = genmKyokaKbn.Ari Then
                             With m_GamenKyoka
                                 .EditValue = False
                                 .DbKousin = False
@@ -360,7 +360,7 @@ Partial Public Class FRM_D11_001
                                      & "　拠点間で採番範囲が重複しないように設定されています。）", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 End If
                 If m_UriNew.DEN_NO = 999999999 Then
-                    If gunyUSE_ZEIDENPYU = genmUseZeiDenpyu.Sime Then
+                    If gunyUSE_ZEIDENPYU = genmKyokaKbn.Ari Then
                         m_GamenKyoka.DbKousin = False
                         MessageBox.Show("指定されたデータは請求時一括消費税データです。" & vbCrLf _
                                          & "現在の運用設定では、この画面で削除することはできません。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

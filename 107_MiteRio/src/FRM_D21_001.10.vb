@@ -86,7 +86,7 @@ Partial Public Class FRM_D21_001
 
             For intCnt = 0 To dst.Tables(0).Rows.Count - 1
                 'チェックフラグ参照
-                If CType(dst.Tables(0).Rows(intCnt).Item("CHECK_FL"), Integer) = FKDef.onf.Hon Then
+                If CType(dst.Tables(0).Rows(intCnt).Item("CHECK_FL"), Integer) = FKDef.genmKyokaKbn.Ari Then
                     strKomk = Trim(CType(dst.Tables(0).Rows(intCnt).Item("KOUMOKU"), String))
                     Select Case strKomk
 
@@ -284,7 +284,7 @@ Partial Public Class FRM_D21_001
 
         For i = 0 To m_DenkuHtu.Length - 1
             Select Case m_DenkuHtu(i).GENKAKE_FL
-                Case FKDef.genmGenKakeFl.Hon '共通行か１致する現掛区分の行
+                Case FKDef.genmGenKakeFl.None '共通行か１致する現掛区分の行
 
                 Case PI_GenkakeFl
 

@@ -432,7 +432,7 @@ Partial Public Class FRM_D21_001
     ''' Types are matched by exact TypeName, so a control whose class derives from a listed type is
     ''' skipped.
     ''' </summary>
-    Private Sub SetChildCtrlEnabled(ByRef PI_Container As Control, ByVal PI_ChildEnabled As Boolean)
+    Private Sub SetChildCtrlEnabled(ByVal PI_Container As Control, ByVal PI_ChildEnabled As Boolean)
         For Each ctlChild As Control In PI_Container.Controls
             Select Case TypeName(ctlChild)
                 Case "Ctl_GcColorText", "Ctl_GcColorNum", "Ctl_GcColorDate",

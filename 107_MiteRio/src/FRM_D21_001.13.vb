@@ -106,24 +106,24 @@ Partial Public Class FRM_D21_001
 
 
             '行タイムスタンプを取得する
-            wTimeStamp = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_ROW_TIMESTAMP).Dan, m_SpdInfo.Fld(_COL_ROW_TIMESTAMP).Retu)
+            wTimeStamp = SpdComm.GetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             FK07.FK07_GetDenkuIdx(m_DenkuHtu, wTimeStamp)
 
             Select Case wColIdx
-                Case _COL_Nounyusakicd
-                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_ROW_TIMESTAMP).Dan, m_SpdInfo.Fld(_COL_ROW_TIMESTAMP).Retu, wCode, wSet)
+                Case fldId.DENKU_RM
+                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu, wCode, wSet)
                     If wSet Then
-                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_Nounyusakimei).Dan, m_SpdInfo.Fld(_COL_Nounyusakimei).Retu, wText, False)
+                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.DENKU_RM).Dan, m_SpdInfo.Fld(fldId.DENKU_RM).Retu, wText, False)
                         SpdInput_On_Denku(R, True)
                     End If
 
-                Case _COL_Nounyusakisubcd
+                Case fldId.NYUUKA_RM
                     SpdComm.SetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(42).Dan, m_SpdInfo.Fld(42).Retu, wCode, wSet)
                     If wSet Then
-                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_Nounyusakiedano).Dan, m_SpdInfo.Fld(_COL_Nounyusakiedano).Retu, wText, False)
+                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.NYUUKA_RM).Dan, m_SpdInfo.Fld(fldId.NYUUKA_RM).Retu, wText, False)
                     End If
 
-                Case _COL_HinCd
+                Case fldId.HIN_CD
                     If wStrVal = "" Then
                         m_MeisaiInput_Hin.Initialize()
                     Else
@@ -157,7 +157,7 @@ Partial Public Class FRM_D21_001
                         System.Windows.Forms.Application.DoEvents()
                     End If
 
-                Case _COL_SoukoCd
+                Case fldId.SOUKO_CD
                     ' The warehouse is looked up only when no warehouse code is cached. A cached
                     ' code is written as it is.
                     If m_MeisaiInput_Souko.SOUKO_CD.Trim = "" Then
@@ -171,56 +171,56 @@ Partial Public Class FRM_D21_001
 
                     SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, m_MeisaiInput_Souko.SOUKO_CD, wSet)
                     If wSet Then
-                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_SoukoRm).Dan, m_SpdInfo.Fld(_COL_SoukoRm).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
-                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_SoukoJigyoCd).Dan, m_SpdInfo.Fld(_COL_SoukoJigyoCd).Retu, m_MeisaiInput_Souko.Souko_JIGYOU_CD, False)
+                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, m_MeisaiInput_Souko.SOUKO_RM, False)
+                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Dan, m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Retu, m_MeisaiInput_Souko.Souko_JIGYOU_CD, False)
                     End If
 
-                Case _COL_MeinoukiYmd
+                Case fldId.NOUKI_YMD
                     SpdComm.SetCellValue_Date(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wStrVal, wSet)
                     If wSet Then
                         SpdInput_On_MeiNoukiYmd(R, True)
                     End If
 
-                Case _COL_GTankaFl
+                Case fldId.G_TANKA_FL
                     SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wStrVal, wSet)
                     If wSet Then
                         SpdInput_On_GTankaFl(R, True, True)
                     End If
-                Case _COL_IriSurSeisuu, _COL_IriSur_DecimalVal
+                Case fldId.IRI_SUR, fldId.CASE_SUR
                     SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wSngVal, wSet)
                     If wSet Then
                         SpdInput_On_IriSur_CaseSur(R, True, True)
                     End If
 
                 '参照コードが手入力される要素セルが対象
-                Case _COL_Jur
-                    SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(_COL_Jur).Dan, m_SpdInfo.Fld(_COL_Jur).Retu, wSngVal, wSet)
+                Case fldId.JUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, wSngVal, wSet)
                     SpdInput_On_Jur(R, True)
-                Case _COL_Sur
-                    SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(_COL_Sur).Dan, m_SpdInfo.Fld(_COL_Sur).Retu, wSngVal, wSet)
+                Case fldId.SUR
+                    SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, wSngVal, wSet)
                     If wSet Then
                         SpdInput_On_Sur(R, True)
                     End If
-                Case _COL_ColorPtn
+                Case fldId.TANI_NM
                     ' The colour pattern is cut to 4 and trimmed before it is stored.
                     wStrVal = Com06.Com06_StrCut(wStrVal, 4, "L", False) : wStrVal = wStrVal.Trim
-                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_ColorPtn).Dan, m_SpdInfo.Fld(_COL_ColorPtn).Retu, wStrVal, wSet)
-                Case _COL_Tanka
+                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.TANI_NM).Dan, m_SpdInfo.Fld(fldId.TANI_NM).Retu, wStrVal, wSet)
+                Case fldId.TANKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wSngVal, wSet)
                     If wSet Then
                         SpdInput_On_Tanka(R, True)
                     End If
-                Case _COL_Kin
+                Case fldId.KIN
                     SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wSngVal, wSet)
                     If wSet Then
                         SpdInput_On_Kin(R, True)
                     End If
-                Case _COL_GaiTanka
+                Case fldId.GAI_TANKA
                     SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wSngVal, wSet)
                     If wSet Then
                         SpdInput_On_GaiTanka(R, True)
                     End If
-                Case _COL_GaiKin
+                Case fldId.GAI_KIN
                     SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wSngVal, wSet)
                     If wSet Then
                         SpdInput_On_GaiKin(R, True)
@@ -228,24 +228,24 @@ Partial Public Class FRM_D21_001
 
                 ' The editor value is not used here. The four order-link fields come from
                 ' m_MeisaiInput_JLineNo, and wSet is forced on so the update button is enabled.
-                Case _COL_JyuNo
-                    SpdComm.SetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(_COL_JDataNo).Dan, m_SpdInfo.Fld(_COL_JDataNo).Retu, m_MeisaiInput_JLineNo.JDATA_NO, False)
-                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_JyuNo).Dan, m_SpdInfo.Fld(_COL_JyuNo).Retu, m_MeisaiInput_JLineNo.JYU_NO, False)
-                    SpdComm.SetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(_COL_JMeiSeq).Dan, m_SpdInfo.Fld(_COL_JMeiSeq).Retu, m_MeisaiInput_JLineNo.JMEI_SEQ, False)
-                    SpdComm.SetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(_COL_LineNo).Dan, m_SpdInfo.Fld(_COL_LineNo).Retu, m_MeisaiInput_JLineNo.LINE_NO, False)
+                Case fldId.JYU_NO
+                    SpdComm.SetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.JDATA_NO).Dan, m_SpdInfo.Fld(fldId.JDATA_NO).Retu, m_MeisaiInput_JLineNo.JDATA_NO, False)
+                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.JYU_NO).Dan, m_SpdInfo.Fld(fldId.JYU_NO).Retu, m_MeisaiInput_JLineNo.JYU_NO, False)
+                    SpdComm.SetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.JMEI_SEQ).Dan, m_SpdInfo.Fld(fldId.JMEI_SEQ).Retu, m_MeisaiInput_JLineNo.JMEI_SEQ, False)
+                    SpdComm.SetCellValue_Integer(spd1_Main, R + m_SpdInfo.Fld(fldId.JLINE_NO).Dan, m_SpdInfo.Fld(fldId.JLINE_NO).Retu, m_MeisaiInput_JLineNo.LINE_NO, False)
                     wSet = True
 
-                Case _COL_ZeiKbn
-                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_ZeiRtMaster).Dan, m_SpdInfo.Fld(_COL_ZeiRtMaster).Retu, wCode, wSet)
+                Case fldId.KAZEI_RM
+                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu, wCode, wSet)
                     If wSet Then
-                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_ZeiKbnCd).Dan, m_SpdInfo.Fld(_COL_ZeiKbnCd).Retu, wText, False)
+                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, wText, False)
                         SpdInput_On_Kazei(R, True)
                     End If
 
-                Case _COL_Ondo2, _COL_LotNo
+                Case fldId.HIN_NM1, fldId.KIKAKU
                     SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(wColIdx).Dan, m_SpdInfo.Fld(wColIdx).Retu, wStrVal, wSet)
 
-                Case _COL_Bikou
+                Case fldId.BIKOU
                     Dim wBikou10 As String = ""
                     Dim wBikou11 As String = ""
 
@@ -262,31 +262,31 @@ Partial Public Class FRM_D21_001
                         If bikouList.Count() - 1 = 0 Then   '改行なし（row数0）
                             '改行がない場合は10列目のみに文字列を表示する
                             wBikou10 = Com06.Com06_StrCut(bikouList(0).Trim, 20, "L", False).Trim
-                            SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_Bikou).Dan, m_SpdInfo.Fld(_COL_Bikou).Retu, wBikou10, wSet)
+                            SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu, wBikou10, wSet)
                         Else                                '改行あり
                             '改行がある場合、最大2行目までのみ表示可能とする
                             For i As Integer = 0 To bikouList.Count() - 1
                                 Select Case i
                                     Case 0  '1行目
                                         wBikou10 = Com06.Com06_StrCut(bikouList(i).Trim, 20, "L", False).Trim
-                                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_Bikou).Dan, m_SpdInfo.Fld(_COL_Bikou).Retu, wBikou10, wSet)
+                                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu, wBikou10, wSet)
                                     Case 1  '2行目
                                         wBikou11 = Com06.Com06_StrCut(bikouList(i).Trim, 20, "L", False).Trim
-                                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_Bikou + 1).Dan, m_SpdInfo.Fld(_COL_Bikou + 1).Retu, wBikou11, wSet)
+                                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.BIKOU + 1).Dan, m_SpdInfo.Fld(fldId.BIKOU + 1).Retu, wBikou11, wSet)
                                 End Select
                             Next
                         End If
 
                     Else
                         wBikou10 = ""
-                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_Bikou).Dan, m_SpdInfo.Fld(_COL_Bikou).Retu, wBikou10, wSet)
+                        SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.BIKOU).Dan, m_SpdInfo.Fld(fldId.BIKOU).Retu, wBikou10, wSet)
                     End If
 
                 ' The second memo has no field of its own. It is written to the field that follows
-                ' _COL_Bikou, the same cell the second line of a multi-line memo goes to.
-                Case _COL_Bikou2
+                ' fldId.BIKOU, the same cell the second line of a multi-line memo goes to.
+                Case fldId.BIKOU2
                     wStrVal = Com06.Com06_StrCut(wStrVal, 20, "L", False).Trim
-                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(_COL_Bikou + 1).Dan, m_SpdInfo.Fld(_COL_Bikou + 1).Retu, wStrVal, wSet)
+                    SpdComm.SetCellValue_String(spd1_Main, R + m_SpdInfo.Fld(fldId.BIKOU + 1).Dan, m_SpdInfo.Fld(fldId.BIKOU + 1).Retu, wStrVal, wSet)
 
                 Case Else
                     rStr = "カレントセルに該当するスプレッド項目Idxがありません。(CellUpdateFromEditor関数)" & vbNewLine & _
@@ -360,8 +360,8 @@ Partial Public Class FRM_D21_001
 
                 With m_SpdInfo
                     '行Noを取得
-                    wJDataNo = SpdComm.GetCellValue_Integer(spd1_Main, wR + .Fld(_COL_JDataNo).Dan, .Fld(_COL_JDataNo).Retu)
-                    wJMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, wR + .Fld(_COL_JMeiSeq).Dan, .Fld(_COL_JMeiSeq).Retu)
+                    wJDataNo = SpdComm.GetCellValue_Integer(spd1_Main, wR + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu)
+                    wJMeiSeq = SpdComm.GetCellValue_Integer(spd1_Main, wR + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu)
                     If wJDataNo = PI_JDataNo And wJMeiSeq = PI_JMeiSeq Then
                         rtn = 0
                         Exit For

@@ -13,17 +13,6 @@ Partial Public Class FRM_D21_001
 #Region "Spread列インデックス、商品情報のフィールド変数/定数定義"
 
 
-    ''' <summary>
-    ''' The Name of each of these buttons is matched in ShowSetumei to pick its help text.
-    ''' </summary>
-    Public Overrides Property btnF5 As Button
-    Public Overrides Property btnF6 As Button
-    Public Overrides Property btnF7 As Button
-    Public Overrides Property btnF8 As Button
-    Public Overrides Property btnF9 As Button
-    Public Overrides Property btnF10 As Button
-    Public Overrides Property btnF11 As Button
-    Public Overrides Property btnF12 As Button
 #End Region
 
     ''' <summary>
@@ -120,46 +109,46 @@ Partial Public Class FRM_D21_001
                     '-----------------
                     ' 発注明細部
                     '-----------------
-                    Case FKDef.genmHtumGridColumn.K_SAKUJO
+                    Case fldId.DelChk
                         lblSetumei.Text = "【行削除】この行を削除する場合はチェックをつけて下さい"
-                    Case FKDef.genmHtumGridColumn.H_DENKU
+                    Case fldId.DENKU_RM
                         lblSetumei.Text = "【伝区】リストから選択して下さい"
-                    Case FKDef.genmHtumGridColumn.H_NOUKI_KBN
+                    Case fldId.NYUUKA_RM
                         lblSetumei.Text = "【入荷区分】発注数に対する仕入数の割合を、未納/一部/完納 として表示されます"
-                    Case FKDef.genmHtumGridColumn.M_SHNCD_STARTCOL
+                    Case fldId.HIN_CD
                         lblSetumei.Text = "【商品コード】摘要以外の伝区で必須入力です。入力することで他の項目を入力できるようになります"
-                    Case FKDef.genmHtumGridColumn.H_HIN
+                    Case fldId.HIN_NM1
                         lblSetumei.Text = "【品名】商品コード入力時にマスタの品名１が自動設定されます"
-                    Case FKDef.genmHtumGridColumn.H_KIKAKU
+                    Case fldId.KIKAKU
                         lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】商品コード入力時にマスタの" & FK01.gstrKIKAKU_TITLE & "が自動設定されます"
-                    Case FKDef.genmHtumGridColumn.H_SOUKO_CODE, FKDef.genmHtumGridColumn.H_SOUKO_NAME 'F4=倉庫別在庫一覧,space=倉庫参照
+                    Case fldId.SOUKO_CD, fldId.SOUKO_RM 'F4=倉庫別在庫一覧,space=倉庫参照
                         ' The warehouse help is shown only when warehouse use is enabled.
                         ' Otherwise the label stays blank.
                         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【倉庫】商品コード入力時にマスタの倉庫が自動設定されます。 F4=倉庫別在庫一覧、space=倉庫参照"
                         End If
-                    Case FKDef.genmHtumGridColumn.H_NOUKI_YMD
+                    Case fldId.NOUKI_YMD
                         lblSetumei.Text = "【明細納期】ヘッダの納期が自動設定されますので、明細ごとに納期が異なる場合のみ訂正入力して下さい"
-                    Case FKDef.genmHtumGridColumn.H_GEN_KBN
+                    Case fldId.G_TANKA_FL
                         lblSetumei.Text = "【原単価区分】P=員数×単価、K=重量×単価、のいずれかを指定できます。この指定に応じて発注金額が自動計算されます"
-                    Case FKDef.genmHtumGridColumn.M_IRISU
+                    Case fldId.IRI_SUR
                         ' Pack quantity and case count help share the gunyUSE_IRISU_CASE switch.
                         If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【入数】商品コード入力時にマスタの標準入数が自動設定されます"
                         End If
-                    Case FKDef.genmHtumGridColumn.H_CS
+                    Case fldId.CASE_SUR
                         If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
                             lblSetumei.Text = "【ケース数】商品コード入力時に1が自動設定されます"
                         End If
-                    Case FKDef.genmHtumGridColumn.H_JYU_JYURYO
+                    Case fldId.JUR
                         lblSetumei.Text = "【発注重量】原単価区分＝K の場合、重量×単価で金額が計算されます"
-                    Case FKDef.genmHtumGridColumn.H_JYURYO_TANI
+                    Case fldId.JUR_TANI_NM
                         lblSetumei.Text = "【重量単位】商品コード入力時にマスタの重量単位が自動表示されます"
-                    Case FKDef.genmHtumGridColumn.H_JYU_SU
+                    Case fldId.SUR
                         lblSetumei.Text = "【発注数量】原単価区分＝P の場合、数量×単価で金額が計算されます"
-                    Case FKDef.genmHtumGridColumn.H_TANI
+                    Case fldId.TANI_NM
                         lblSetumei.Text = "【単位】商品コード入力時にマスタの単位が自動設定されます"
-                    Case FKDef.genmHtumGridColumn.H_HTU_TANKA 'F3=仕入単価履歴,F4(space)=仕入単価計算
+                    Case fldId.TANKA 'F3=仕入単価履歴,F4(space)=仕入単価計算
                         lblSetumei.Text = "【発注単価】商品コード入力時に運用設定や仕入先の単価種類などに応じて自動設定されます。F3=仕入単価履歴、F4(space)=仕入単価計算"
                         ' The foreign-currency note is appended only when the supplier's
                         ' GAIKOKU_FL is Soto. In that case the yen unit price is the foreign unit
@@ -167,30 +156,30 @@ Partial Public Class FRM_D21_001
                         If m_Sirsk.GAIKOKU_FL = genmGaikokuFl.Soto Then
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は入力できません。「外貨単価×レート」が表示されます"
                         End If
-                    Case FKDef.genmHtumGridColumn.H_CHUKIN
+                    Case fldId.KIN
                         lblSetumei.Text = "【発注金額】自動的に計算されますので基本的には入力不要です"
                         If m_Sirsk.GAIKOKU_FL = genmGaikokuFl.Soto Then
                             lblSetumei.Text &= vbCrLf & "  外貨の場合は入力できません。「外貨金額×レート」が表示されます"
                         End If
-                    Case FKDef.genmHtumGridColumn.H_GTANKA 'F3=仕入単価履歴,F4(space)=仕入単価計算
+                    Case fldId.GAI_TANKA 'F3=仕入単価履歴,F4(space)=仕入単価計算
                         lblSetumei.Text = "【外貨単価】外貨の場合に登録済みの通貨別単価が自動設定されます。仕入先別単価が登録されている場合は仕入先別単価が優先されます。通貨がJPYの場合は入力できません。F3=仕入単価履歴、F4(space)=仕入単価計算"
-                    Case FKDef.genmHtumGridColumn.H_GKINGAKU
+                    Case fldId.GAI_KIN
                         lblSetumei.Text = "【外貨金額】外貨単価をもとに自動的に計算されます。通貨がJPYの場合は入力できません"
-                    Case FKDef.genmHtumGridColumn.H_BIKOU1
+                    Case fldId.BIKOU
                         lblSetumei.Text = "【備考１】この明細に関するコメント等を入力します"
-                    Case FKDef.genmHtumGridColumn.H_BIKOU2
+                    Case fldId.BIKOU2
                         lblSetumei.Text = "【備考２】この明細に関するコメント等を入力します"
-                    Case FKDef.genmHtumGridColumn.H_JYUTYU_NO, FKDef.genmHtumGridColumn.H_JYUTYU_GYO 'F4=受注明細検索画面
+                    Case fldId.JYU_NO, fldId.JLINE_NO 'F4=受注明細検索画面
                         lblSetumei.Text = "【(明細)受注No＆受注行No】特定の受注に原価引当したい場合のみ入力します。F4(space)=受注明細検索画面"
-                    Case FKDef.genmHtumGridColumn.H_CHKMARK
+                    Case fldId.CHECK_MK
                         lblSetumei.Text = "【チェックマーク】付箋代わりとして利用します"
-                    Case FKDef.genmHtumGridColumn.H_ZEI_KBN
+                    Case fldId.KAZEI_RM
                         lblSetumei.Text = "【課税区分】商品コード入力時にマスタの仕入用課税区分が自動設定されます"
                 End Select
                 ' Runs after the Select, so it overrides any weight-column text set above whenever
-                ' the Home display setting is off.
-                If Col_No = genmHtumGridColumn.H_JYU_JYURYO Or Col_No = genmHtumGridColumn.H_JYURYO_TANI Then
-                    If g_Settei.Hyoji_ItemValue(FKDef.genmHyojiItemValue.Home) = False Then
+                ' the weight (JUR) display setting is off.
+                If Col_No = fldId.JUR Or Col_No = fldId.JUR_TANI_NM Then
+                    If g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_JUR) = False Then
                         lblSetumei.Text = ""
                     End If
                 End If

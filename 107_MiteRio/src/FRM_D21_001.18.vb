@@ -160,7 +160,7 @@ Partial Public Class FRM_D21_001
             '画面の再描画
             If PI_IsTukaChanged Then spd1.Refresh()
 
-            Return FKComFunc.RefValue.Success
+            Return FK01.RTN_OK
 
         Catch ex As Exception
 
@@ -197,7 +197,7 @@ Partial Public Class FRM_D21_001
 
         ' Every early return passes back this error value. Only the end of the try block sets
         ' Success.
-        Dim lngRetv As Integer = FKComFunc.RefValue.BaseErrValue
+        Dim lngRetv As Integer = FK01.RTN_ERR
         Dim blnIsAddTarget As Boolean
         Dim rsetTempHb As CLS_D21_Htu.gtypHtuBd
         rsetTempHb = New CLS_D21_Htu.gtypHtuBd
@@ -601,14 +601,14 @@ Partial Public Class FRM_D21_001
             '有効行が一行もなかった場合はエラー
             If PO_HtuData.Bd.Count() = 0 Then
                 ' When no line qualifies, the error code is returned and PO_ErrMsg stays empty.
-                lngRetv = CInt(genmErrValue.pgERR_TARGET_NONE)
+                lngRetv = CInt(Com01Def.Com01Err.Inv)
                 Return lngRetv
             End If
 
             '伝票の消費税を計算する。
             Call CalcDenpyoZei(False)
 
-            lngRetv = FKComFunc.RefValue.Success
+            lngRetv = FK01.RTN_OK
 
         Catch ex As Exception
 
@@ -636,7 +636,7 @@ Partial Public Class FRM_D21_001
                                              ByRef PO_ErrMsg As String
                                              ) As Integer
 
-        Dim lngRetv As Integer = FKComFunc.RefValue.BaseErrValue
+        Dim lngRetv As Integer = FK01.RTN_ERR
         Dim rsetHb As CLS_D21_Htu.gtypHtuBd
         rsetHb = New CLS_D21_Htu.gtypHtuBd
         Dim lineNos As New List(Of Integer)
@@ -699,7 +699,7 @@ Partial Public Class FRM_D21_001
                 Call CalcDenpyoZei(False)
             End If
 
-            lngRetv = FKComFunc.RefValue.Success
+            lngRetv = FK01.RTN_OK
 
         Catch ex As Exception
 
@@ -725,7 +725,7 @@ Partial Public Class FRM_D21_001
                                  ByRef PO_ErrMsg As String
                                  ) As Integer
 
-        Dim lngRetv As Integer = FKComFunc.RefValue.BaseErrValue
+        Dim lngRetv As Integer = FK01.RTN_ERR
 
 
         Try
@@ -799,7 +799,7 @@ Partial Public Class FRM_D21_001
                 End If
             End With
 
-            lngRetv = FKComFunc.RefValue.Success
+            lngRetv = FK01.RTN_OK
 
 
         Catch ex As Exception

@@ -29,41 +29,41 @@ Partial Public Class FRM_D21_001
                     '行見出し項目
                     spd1_Main.RowHeader.Cells(wRow, 0).Value = PI_Bd(ct).LINE_NO          '行NO
                     '-----ヘッダーを除く（表示・非表示に関わらず）-----
-                    Call SpdComm.SetCellValue_Boolean(spd1_Main, wRow + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu, False, False)
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.DENKU_CD).Dan, .Fld(fldF2.DENKU_CD).Retu, PI_Bd(ct).DENKU_CD, False)                   '伝区コード
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.DENKU_NM).Dan, .Fld(fldF2.DENKU_NM).Retu, PI_Bd(ct).DENKU_RM, False)          '伝区名
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.HIN_CD).Dan, .Fld(fldF2.HIN_CD).Retu, PI_Bd(ct).HIN_CD, False)                    '品名コード
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.HIN_NM1).Dan, .Fld(fldF2.HIN_NM1).Retu, PI_Bd(ct).HIN_NM1, False)            '品名
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.KIKAKU).Dan, .Fld(fldF2.KIKAKU).Retu, PI_Bd(ct).KIKAKU, False)                 '規格
+                    Call SpdComm.SetCellValue_Boolean(spd1_Main, wRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False, False)
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, PI_Bd(ct).DENKU_CD, False)                   '伝区コード
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, PI_Bd(ct).DENKU_RM, False)          '伝区名
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, PI_Bd(ct).HIN_CD, False)                    '品名コード
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, PI_Bd(ct).HIN_NM1, False)            '品名
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, PI_Bd(ct).KIKAKU, False)                 '規格
                     ' When warehouses or case counts are not in use, these cells keep the values
                     ' the new row was given.
                     If gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
-                        Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.SOUKO_CD).Dan, .Fld(fldF2.SOUKO_CD).Retu, PI_Bd(ct).SOUKO_CD, False)        '倉庫コード
-                        Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.SOUKO_RM).Dan, .Fld(fldF2.SOUKO_RM).Retu, PI_Bd(ct).SOUKO_RM, False)        '倉庫名
-                        Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.Sou_JIGYOU_CD).Dan, .Fld(fldF2.Sou_JIGYOU_CD).Retu, PI_Bd(ct).Sou_JIGYOU_CD, False)                        '倉庫事業コード
+                        Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, PI_Bd(ct).SOUKO_CD, False)        '倉庫コード
+                        Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, PI_Bd(ct).SOUKO_RM, False)        '倉庫名
+                        Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.Sou_JIGYOU_CD).Dan, .Fld(fldId.Sou_JIGYOU_CD).Retu, PI_Bd(ct).Sou_JIGYOU_CD, False)                        '倉庫事業コード
                     End If
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.G_TANKA_FL).Dan, .Fld(fldF2.G_TANKA_FL).Retu, PI_Bd(ct).G_TANKA_FL, False)      'G単価扱い
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu, PI_Bd(ct).G_TANKA_FL, False)      'G単価扱い
                     If gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                        Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.IRI_SUR).Dan, .Fld(fldF2.IRI_SUR).Retu, PI_Bd(ct).IRI_SUR, False)                 '入数
-                        Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.CASE_SUR).Dan, .Fld(fldF2.CASE_SUR).Retu, PI_Bd(ct).CASE_SUR, False)           'ケース数
+                        Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu, PI_Bd(ct).IRI_SUR, False)                 '入数
+                        Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu, PI_Bd(ct).CASE_SUR, False)           'ケース数
                     End If
-                    Call SpdComm.SetCellValue_Date(spd1_Main, wRow + .Fld(fldF2.NOUKI_YMD).Dan, .Fld(fldF2.NOUKI_YMD).Retu, PI_Bd(ct).NOUKI_YMD, False)               '納期
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.JUR).Dan, .Fld(fldF2.JUR).Retu, PI_Bd(ct).JUR, False)                        '重量
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.Hin_JUR_TANI_NM).Dan, .Fld(fldF2.Hin_JUR_TANI_NM).Retu, PI_Bd(ct).Hin_JUR_TANI_NM, False)                        '重量単位
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.SUR).Dan, .Fld(fldF2.SUR).Retu, PI_Bd(ct).SUR, False)                          '数量
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.TANI_NM).Dan, .Fld(fldF2.TANI_NM).Retu, PI_Bd(ct).TANI_NM, False)                  '単位
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.TANKA).Dan, .Fld(fldF2.TANKA).Retu, PI_Bd(ct).TANKA, False)                     '単価
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.KIN).Dan, .Fld(fldF2.KIN).Retu, PI_Bd(ct).KIN, False)                        '金額
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.GAI_TANKA).Dan, .Fld(fldF2.GAI_TANKA).Retu, PI_Bd(ct).GAI_TANKA, False) '外貨単価
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.GAI_KIN).Dan, .Fld(fldF2.GAI_KIN).Retu, PI_Bd(ct).GAI_KIN, False)          '外貨金額
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.BIKOU).Dan, .Fld(fldF2.BIKOU).Retu, PI_Bd(ct).BIKOU, False) '備考1
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.BIKOU2).Dan, .Fld(fldF2.BIKOU2).Retu, PI_Bd(ct).BIKOU2, False)           '備考2
+                    Call SpdComm.SetCellValue_Date(spd1_Main, wRow + .Fld(fldId.NOUKI_YMD).Dan, .Fld(fldId.NOUKI_YMD).Retu, PI_Bd(ct).NOUKI_YMD, False)               '納期
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu, PI_Bd(ct).JUR, False)                        '重量
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.JUR_TANI_NM).Dan, .Fld(fldId.JUR_TANI_NM).Retu, PI_Bd(ct).Hin_JUR_TANI_NM, False)                        '重量単位
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, PI_Bd(ct).SUR, False)                          '数量
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, PI_Bd(ct).TANI_NM, False)                  '単位
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, PI_Bd(ct).TANKA, False)                     '単価
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, PI_Bd(ct).KIN, False)                        '金額
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu, PI_Bd(ct).GAI_TANKA, False) '外貨単価
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu, PI_Bd(ct).GAI_KIN, False)          '外貨金額
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu, PI_Bd(ct).BIKOU, False) '備考1
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu, PI_Bd(ct).BIKOU2, False)           '備考2
                     '-----表示には使わないが、内部データで使用する項目-----
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.JDATA_NO).Dan, .Fld(fldF2.JDATA_NO).Retu, PI_Bd(ct).JDATA_NO, False)            '受注伝票番号
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.JYU_NO).Dan, .Fld(fldF2.JYU_NO).Retu, PI_Bd(ct).JYU_NO, False)                '受注NO
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.JMEI_SEQ).Dan, .Fld(fldF2.JMEI_SEQ).Retu, PI_Bd(ct).JMEI_SEQ, False)            '受注明細SEQ
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.JLINE_NO).Dan, .Fld(fldF2.JLINE_NO).Retu, PI_Bd(ct).JLINE_NO, False)            '受注明細行NO
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.NYUUKA_FL).Dan, .Fld(fldF2.NYUUKA_FL).Retu, PI_Bd(ct).NYUUKA_FL, False)            '確定フラグ（入荷済）
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.JDATA_NO).Dan, .Fld(fldId.JDATA_NO).Retu, PI_Bd(ct).JDATA_NO, False)            '受注伝票番号
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.JYU_NO).Dan, .Fld(fldId.JYU_NO).Retu, PI_Bd(ct).JYU_NO, False)                '受注NO
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.JMEI_SEQ).Dan, .Fld(fldId.JMEI_SEQ).Retu, PI_Bd(ct).JMEI_SEQ, False)            '受注明細SEQ
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.JLINE_NO).Dan, .Fld(fldId.JLINE_NO).Retu, PI_Bd(ct).JLINE_NO, False)            '受注明細行NO
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.NYUUKA_FL).Dan, .Fld(fldId.NYUUKA_FL).Retu, PI_Bd(ct).NYUUKA_FL, False)            '確定フラグ（入荷済）
                     ' 表示用に、テキスト変換する。
                     Dim s As String = ""
                     ' Any flag other than All or Itibu, including an unset one, is shown as not
@@ -76,34 +76,34 @@ Partial Public Class FRM_D21_001
                         Case Else
                             s = "未納"
                     End Select
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.NOUKI_COMP_FL).Dan, .Fld(fldF2.NOUKI_COMP_FL).Retu, s, False)    '納期完了
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.NyuukaCnt).Dan, .Fld(fldF2.NyuukaCnt).Retu, PI_Bd(ct).NyuukaCnt, False)     '入荷済仕入伝票枚数（材料仕入で仕入済でないものだけを含む）
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.NYUUKA_RM).Dan, .Fld(fldId.NYUUKA_RM).Retu, s, False)    '納期完了
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.NyuukaCnt).Dan, .Fld(fldId.NyuukaCnt).Retu, PI_Bd(ct).NyuukaCnt, False)     '入荷済仕入伝票枚数（材料仕入で仕入済でないものだけを含む）
                     ' Any non-zero CHECK_MK counts as a taxable item.
-                    Call SpdComm.SetCellValue_Boolean(spd1_Main, wRow + .Fld(fldF2.KAZEI_HIN_FL).Dan, .Fld(fldF2.KAZEI_HIN_FL).Retu, (PI_Bd(ct).CHECK_MK <> 0), False)         '課税品フラグ
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.KAZEI_CD).Dan, .Fld(fldF2.KAZEI_CD).Retu, PI_Bd(ct).KAZEI_CD, False)           '課税区分コード
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.KAZEI_RM).Dan, .Fld(fldF2.KAZEI_RM).Retu, PI_Bd(ct).KAZEI_RM, False)           '課税区分名
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.HMEI_SEQ).Dan, .Fld(fldF2.HMEI_SEQ).Retu, PI_Bd(ct).HMEI_SEQ, False)        '発注明細SEQ（現状使われていない）
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.ZEIRIT).Dan, .Fld(fldF2.ZEIRIT).Retu, PI_Bd(ct).ZEIRIT, False)             '税率
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.ZEIOFF).Dan, .Fld(fldF2.ZEIOFF).Retu, PI_Bd(ct).ZEIOFF, False)           '税対象額
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.ZEI).Dan, .Fld(fldF2.ZEI).Retu, PI_Bd(ct).ZEI, False)                        '税額
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.HIN_SYU_CD).Dan, .Fld(fldF2.HIN_SYU_CD).Retu, PI_Bd(ct).HIN_SYU_CD, False) '品種コード
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.HIN_SYU_BNR).Dan, .Fld(fldF2.HIN_SYU_BNR).Retu, PI_Bd(ct).HIN_SYU_BNR, False) '品種分類
-                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldF2.Hin_JIGYOU_CD).Dan, .Fld(fldF2.Hin_JIGYOU_CD).Retu, PI_Bd(ct).Hin_JIGYOU_CD, False)            '品名事業コード
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.HIN_SYOKEIHI_FL).Dan, .Fld(fldF2.HIN_SYOKEIHI_FL).Retu, PI_Bd(ct).Hin_SYOKEIHI_FL, False)   '消耗品フラグ
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.HIN_TANI_JUR).Dan, .Fld(fldF2.HIN_TANI_JUR).Retu, PI_Bd(ct).Hin_TANI_JUR, False)    '品名単位重量
-                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldF2.HIN_HIRI_SUR).Dan, .Fld(fldF2.HIN_HIRI_SUR).Retu, PI_Bd(ct).Hin_HIRI_SUR, False)  '品名秘匿数量
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.HIN_ZAIKO_YOUHI).Dan, .Fld(fldF2.HIN_ZAIKO_YOUHI).Retu, PI_Bd(ct).Hin_ZAIKO_YOUHI, False) '品名在庫管理要否区分
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.DOUJIHTU_JDATA_NO).Dan, .Fld(fldF2.DOUJIHTU_JDATA_NO).Retu, PI_Bd(ct).DOUJIHTU_JDATA_NO, False)   '同時伝票受注伝票番号
-                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldF2.DOUJIHTU_JMEI_SEQ).Dan, .Fld(fldF2.DOUJIHTU_JMEI_SEQ).Retu, PI_Bd(ct).DOUJIHTU_JMEI_SEQ, False)   '同時伝票受注明細SEQ
+                    Call SpdComm.SetCellValue_Boolean(spd1_Main, wRow + .Fld(fldId.CHECK_MK).Dan, .Fld(fldId.CHECK_MK).Retu, (PI_Bd(ct).CHECK_MK <> 0), False)         '課税品フラグ
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, PI_Bd(ct).KAZEI_CD, False)           '課税区分コード
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, PI_Bd(ct).KAZEI_RM, False)           '課税区分名
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.HMEI_SEQ).Dan, .Fld(fldId.HMEI_SEQ).Retu, PI_Bd(ct).HMEI_SEQ, False)        '発注明細SEQ（現状使われていない）
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, PI_Bd(ct).ZEIRIT, False)             '税率
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, PI_Bd(ct).ZEIOFF, False)           '税対象額
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, PI_Bd(ct).ZEI, False)                        '税額
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, PI_Bd(ct).HIN_SYU_CD, False) '品種コード
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, PI_Bd(ct).HIN_SYU_BNR, False) '品種分類
+                    Call SpdComm.SetCellValue_String(spd1_Main, wRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, PI_Bd(ct).Hin_JIGYOU_CD, False)            '品名事業コード
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.HIN_SYOKEIHI_FL).Dan, .Fld(fldId.HIN_SYOKEIHI_FL).Retu, PI_Bd(ct).Hin_SYOKEIHI_FL, False)   '消耗品フラグ
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.HIN_TANI_JUR).Dan, .Fld(fldId.HIN_TANI_JUR).Retu, PI_Bd(ct).Hin_TANI_JUR, False)    '品名単位重量
+                    Call SpdComm.SetCellValue_Decimal(spd1_Main, wRow + .Fld(fldId.HIN_HIRI_SUR).Dan, .Fld(fldId.HIN_HIRI_SUR).Retu, PI_Bd(ct).Hin_HIRI_SUR, False)  '品名秘匿数量
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.HIN_ZAIKO_YOUHI).Dan, .Fld(fldId.HIN_ZAIKO_YOUHI).Retu, PI_Bd(ct).Hin_ZAIKO_YOUHI, False) '品名在庫管理要否区分
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.DOUJIHTU_JDATA_NO).Dan, .Fld(fldId.DOUJIHTU_JDATA_NO).Retu, PI_Bd(ct).DOUJIHTU_JDATA_NO, False)   '同時伝票受注伝票番号
+                    Call SpdComm.SetCellValue_Integer(spd1_Main, wRow + .Fld(fldId.DOUJIHTU_JMEI_SEQ).Dan, .Fld(fldId.DOUJIHTU_JMEI_SEQ).Retu, PI_Bd(ct).DOUJIHTU_JMEI_SEQ, False)   '同時伝票受注明細SEQ
                     ' This overrides the lock SpdAddNewRow put on the delete box. Loaded lines can
                     ' be deleted only when row deletion is allowed and no received purchase slip
                     ' exists for the line.
                     If m_GamenKyoka.RowDel = True AndAlso PI_Bd(ct).NyuukaCnt = 0 Then      '入荷済仕入伝票が１枚もない場合表示する
-                        spd1_Main.Cells(wRow + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu).Locked = False
-                        Call SpdComm.SetCellState_Editable(spd1_Main, wRow + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu, True) '行削除
+                        spd1_Main.Cells(wRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                        Call SpdComm.SetCellState_Editable(spd1_Main, wRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True) '行削除
                     Else
-                        spd1_Main.Cells(wRow + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu).Locked = True
-                        Call SpdComm.SetCellState_Editable(spd1_Main, wRow + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu, False) '行削除しない
+                        spd1_Main.Cells(wRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                        Call SpdComm.SetCellState_Editable(spd1_Main, wRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False) '行削除しない
                     End If
                     ' The colour covers all DanSuu rows of the line across the display columns.
                     ' Other slip codes are set to black explicitly.
@@ -155,7 +155,7 @@ Partial Public Class FRM_D21_001
                     ' The search supplies only the first editable row. The column is then replaced
                     ' by the item-code column.
                     Call SpdComm2.SearchNextCell(m_SpdInfo, .ActiveSheet, 0, 0, SpdComm2.SearchDirection.NextEditableNoSkip, m_curRow, m_curCol)
-                    m_curCol = m_SpdInfo.Fld(CInt(fldF2.HIN_CD)).Retu   '合計行でも品名コードだけは必ず入力項目なので初期位置とする
+                    m_curCol = m_SpdInfo.Fld(CInt(fldId.HIN_CD)).Retu   '合計行でも品名コードだけは必ず入力項目なので初期位置とする
                     Call .ActiveSheet.SetActiveCell(m_curRow, m_curCol)
                     Call .ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
                 End With
@@ -186,29 +186,29 @@ Partial Public Class FRM_D21_001
             With m_SpdInfo
                 '-----デフォルト値表示すべき項目に初期データをセットする-----
                 '外貨単価の小数桁数はマスタの設定に従う
-                CType(spd1_Main.Cells(PI_RowPos + .Fld(fldF2.GAI_TANKA).Dan, .Fld(fldF2.GAI_TANKA).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_TANKA_KETA
+                CType(spd1_Main.Cells(PI_RowPos + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_TANKA_KETA
                 '外貨金額の小数桁数はマスタの設定に従う
-                CType(spd1_Main.Cells(PI_RowPos + .Fld(fldF2.GAI_KIN).Dan, .Fld(fldF2.GAI_KIN).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_KIN_KETA
+                CType(spd1_Main.Cells(PI_RowPos + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu).CellType, CurrencyCellType).DecimalPlaces = m_Target.GAI_KIN_KETA
                 '伝区
                 Dim nDenkuIdx As Integer
                 ' A code that is blank or only spaces falls back to the default slip type.
                 If PI_DenkuCd.Trim <> "" Then
                     nDenkuIdx = FK07.FK07_GetDenkuIdx(m_DenkuHtu, PI_DenkuCd)
-                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldF2.DENKU_CD).Dan, .Fld(fldF2.DENKU_CD).Retu, m_DenkuHtu(nDenkuIdx).DENKU_CD, False)     '伝区コード
-                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldF2.DENKU_NM).Dan, .Fld(fldF2.DENKU_NM).Retu, m_DenkuHtu(nDenkuIdx).DENKU_RM, False)   '伝区名
+                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, m_DenkuHtu(nDenkuIdx).DENKU_CD, False)     '伝区コード
+                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuHtu(nDenkuIdx).DENKU_RM, False)   '伝区名
                 Else
                     ' m_nInitDenkuIdx must be a valid index into m_DenkuHtu. Otherwise the add
                     ' fails, and the failure is only shown in a message box.
-                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldF2.DENKU_CD).Dan, .Fld(fldF2.DENKU_CD).Retu, m_DenkuHtu(m_nInitDenkuIdx).DENKU_CD, False)     '伝区コード
-                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldF2.DENKU_NM).Dan, .Fld(fldF2.DENKU_NM).Retu, m_DenkuHtu(m_nInitDenkuIdx).DENKU_RM, False)   '伝区名
+                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu, m_DenkuHtu(m_nInitDenkuIdx).DENKU_CD, False)     '伝区コード
+                    Call SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Fld(fldId.DENKU_RM).Dan, .Fld(fldId.DENKU_RM).Retu, m_DenkuHtu(m_nInitDenkuIdx).DENKU_RM, False)   '伝区名
                 End If
                 '---ここまで---
                 If m_GamenKyoka.RowDel = True AndAlso PI_RowPos < spd1_Main.RowCount - .DanSuu Then      '新規行以外の場合は削除可
-                    spd1_Main.Cells(PI_RowPos + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu).Locked = False
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu, True) '行削除
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = False
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, True) '行削除
                 Else
-                    spd1_Main.Cells(PI_RowPos + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu).Locked = True
-                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldF2.CHK).Dan, .Fld(fldF2.CHK).Retu, False) '行削除しない
+                    spd1_Main.Cells(PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu).Locked = True
+                    Call SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu, False) '行削除しない
                 End If
             End With
 

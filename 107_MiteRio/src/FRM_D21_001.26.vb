@@ -24,56 +24,52 @@ Partial Public Class FRM_D21_001
             '//===================================================================
             With m_SpdInfo
 
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.HinNm).Dan, .Fld(FKDef.FldID.DataCol.HinNm).Retu, "")
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Keisiki).Dan, .Fld(FKDef.FldID.DataCol.Keisiki).Retu, "")
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu, "")
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu, "")
 
-                ' Cleared only when FK01.gunyUSE_SOUKO is Ari; otherwise SoukoCd, SoukoNm and
-                ' Sei_DenNo keep their values.
+                ' Cleared only when FK01.gunyUSE_SOUKO is Ari; otherwise SOUKO_CD, SOUKO_RM and
+                ' Sou_JIGYOU_CD keep their values.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
 
-                    Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.SoukoCd).Dan, .Fld(FKDef.FldID.DataCol.SoukoCd).Retu, "")
-                    Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.SoukoNm).Dan, .Fld(FKDef.FldID.DataCol.SoukoNm).Retu, "")
+                    Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu, "")
+                    Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu, "")
 
-                    Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Sei_DenNo).Dan, .Fld(FKDef.FldID.DataCol.Sei_DenNo).Retu, "")
+                    Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_JIGYOU_CD).Dan, .Fld(fldId.Sou_JIGYOU_CD).Retu, "")
 
                 End If
 
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.HinCd).Dan, .Fld(FKDef.FldID.DataCol.HinCd).Retu, "")
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu, "")
 
-                ' Iri_U and Iri_S are zeroed only when FK01.gunyUSE_IRISU_CASE is Ari; otherwise
+                ' IRI_SUR and CASE_SUR are zeroed only when FK01.gunyUSE_IRISU_CASE is Ari; otherwise
                 ' they keep their values.
                 If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Ari Then
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Iri_U).Dan, .Fld(FKDef.FldID.DataCol.Iri_U).Retu, Decimal.Zero)
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Iri_S).Dan, .Fld(FKDef.FldID.DataCol.Iri_S).Retu, Decimal.Zero)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu, Decimal.Zero)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu, Decimal.Zero)
                 End If
 
                 ' From here on, quantities, prices, amounts and the numbers linking the line to
                 ' other slips are reset to zero or empty. Nothing from the previous product is
                 ' left to feed later calculations.
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Juryo).Dan, .Fld(FKDef.FldID.DataCol.Juryo).Retu, Decimal.Zero)
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Juryo_Tani).Dan, .Fld(FKDef.FldID.DataCol.Juryo_Tani).Retu, "")
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Su).Dan, .Fld(FKDef.FldID.DataCol.Su).Retu, Decimal.Zero)
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Tani).Dan, .Fld(FKDef.FldID.DataCol.Tani).Retu, "")
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GenTanka).Dan, .Fld(FKDef.FldID.DataCol.GenTanka).Retu, Decimal.Zero)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Kin).Dan, .Fld(FKDef.FldID.DataCol.Kin).Retu, Decimal.Zero)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiTanka).Dan, .Fld(FKDef.FldID.DataCol.GaiTanka).Retu, Decimal.Zero)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiKin).Dan, .Fld(FKDef.FldID.DataCol.GaiKin).Retu, Decimal.Zero)
-                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Zyus_Su).Dan, .Fld(FKDef.FldID.DataCol.Zyus_Su).Retu, 0)
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Sei_ID).Dan, .Fld(FKDef.FldID.DataCol.Sei_ID).Retu, "")
-                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Nou_Su).Dan, .Fld(FKDef.FldID.DataCol.Nou_Su).Retu, 0)
-                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Sire_Gyo).Dan, .Fld(FKDef.FldID.DataCol.Sire_Gyo).Retu, 0)
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.SiireNo).Dan, .Fld(FKDef.FldID.DataCol.SiireNo).Retu, "")
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Kei_DenNo).Dan, .Fld(FKDef.FldID.DataCol.Kei_DenNo).Retu, "")
-                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Dtl_Num).Dan, .Fld(FKDef.FldID.DataCol.Dtl_Num).Retu, 0)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.UOM_ketasu).Dan, .Fld(FKDef.FldID.DataCol.UOM_ketasu).Retu, Decimal.Zero)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.UOM_su).Dan, .Fld(FKDef.FldID.DataCol.UOM_su).Retu, Decimal.Zero)
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.UOM_tani).Dan, .Fld(FKDef.FldID.DataCol.UOM_tani).Retu, "")
-                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.S_HIN_SU).Dan, .Fld(FKDef.FldID.DataCol.S_HIN_SU).Retu, 0)
-                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.KeisanKikan).Dan, .Fld(FKDef.FldID.DataCol.KeisanKikan).Retu, "")
-                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Sire_DenNo).Dan, .Fld(FKDef.FldID.DataCol.Sire_DenNo).Retu, 0)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Tan_Juryo).Dan, .Fld(FKDef.FldID.DataCol.Tan_Juryo).Retu, Decimal.Zero)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Seg1Kg).Dan, .Fld(FKDef.FldID.DataCol.Seg1Kg).Retu, Decimal.Zero)
-                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.NehikiSu).Dan, .Fld(FKDef.FldID.DataCol.NehikiSu).Retu, 0)
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu, Decimal.Zero)
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.JUR_TANI_NM).Dan, .Fld(fldId.JUR_TANI_NM).Retu, "")
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, Decimal.Zero)
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan, .Fld(fldId.TANI_NM).Retu, "")
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, Decimal.Zero)
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, Decimal.Zero)
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu, Decimal.Zero)
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu, Decimal.Zero)
+                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_SYOKEIHI_FL).Dan, .Fld(fldId.Hin_SYOKEIHI_FL).Retu, 0)
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu, "")
+                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan, .Fld(fldId.Hin_ZAIKO_YOUHI).Retu, 0)
+                Call SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan, .Fld(fldId.ZEIRIT).Retu, 0)
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan, .Fld(fldId.KAZEI_RM).Retu, "")
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan, .Fld(fldId.HIN_SYU_CD).Retu, "")
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIOFF).Dan, .Fld(fldId.ZEIOFF).Retu, Decimal.Zero)
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.ZEI).Dan, .Fld(fldId.ZEI).Retu, Decimal.Zero)
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan, .Fld(fldId.HIN_SYU_BNR).Retu, "")
+                Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan, .Fld(fldId.Hin_JIGYOU_CD).Retu, "")
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu, Decimal.Zero)
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIRI_SUR).Dan, .Fld(fldId.Hin_HIRI_SUR).Retu, Decimal.Zero)
 
             End With
 
@@ -119,7 +115,7 @@ Partial Public Class FRM_D21_001
     '//--------------------------------------------------------------------------------
     Private Sub SpdInput_On_IriSur_CaseSur(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True, Optional ByVal PI_RefreshGenZaiko As Boolean = True)
 
-        ' Derives the quantity from the Iri_U and Iri_S cells and passes a changed quantity on to
+        ' Derives the quantity from the IRI_SUR and CASE_SUR cells and passes a changed quantity on to
         ' SpdInput_On_Sur.
         Dim RT As String = ""
 
@@ -132,11 +128,11 @@ Partial Public Class FRM_D21_001
         Try
 
             With m_SpdInfo
-                Val_D2 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Iri_U).Dan, .Fld(FKDef.FldID.DataCol.Iri_U).Retu)
-                Val_D3 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Iri_S).Dan, .Fld(FKDef.FldID.DataCol.Iri_S).Retu)
+                Val_D2 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.IRI_SUR).Dan, .Fld(fldId.IRI_SUR).Retu)
+                Val_D3 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)
                 ' Val_D4 starts at zero, so Su is written as zero unless AutoCalc_Sur sets it.
                 AutoCalc_Sur(Val_D2, Val_D3, Val_D4)
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Su).Dan, .Fld(FKDef.FldID.DataCol.Su).Retu, Val_D4, Changed_D4)
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu, Val_D4, Changed_D4)
 
                 ' Weight and amount follow only when Changed_D4 is True. Otherwise nothing further
                 ' runs, and totals are not refreshed even if PI_RefreshTotal is True.
@@ -165,7 +161,7 @@ Partial Public Class FRM_D21_001
     '//-------------------------------------------------------------------------
     Private Sub SpdInput_On_Sur(ByVal PI_FirstRow As Integer, Optional ByVal PI_RefreshTotal As Boolean = True)
 
-        ' Quantity handler. It derives the weight from Tan_Juryo and quantity, then derives the
+        ' Quantity handler. It derives the weight from Hin_TANI_JUR and quantity, then derives the
         ' line amount in yen or foreign currency from weight, quantity and unit price.
         Dim RT As String = ""
         Dim Val_D12 As Decimal = Nothing
@@ -186,29 +182,29 @@ Partial Public Class FRM_D21_001
                 '//-----------------------------------------
                 '//　伝票区分コード取得
                 '//-----------------------------------------
-                Dim CD_DenKbn As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.DenkuKbn).Dan, .Fld(FKDef.FldID.DataCol.DenkuKbn).Retu)
+                Dim CD_DenKbn As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 '//-----------------------------------------
-                '//　仕入先コード取得
+                '//　原単価区分取得
                 '//-----------------------------------------
-                Dim CD_SIRE_SAKI As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.SireCd).Dan, .Fld(FKDef.FldID.DataCol.SireCd).Retu)
+                Dim CD_SIRE_SAKI As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu)
 
                 '//-----------------------------------------
                 '//　商品コード取得
                 '//-----------------------------------------
-                Dim CD_HIN_CD As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.HinCd).Dan, .Fld(FKDef.FldID.DataCol.HinCd).Retu)
+                Dim CD_HIN_CD As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
-                Dim Val_D11 As Decimal = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Iri_S).Dan, .Fld(FKDef.FldID.DataCol.Iri_S).Retu)
+                Dim Val_D11 As Decimal = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)
 
                 '//----------------------------------------------------------------
                 '// 数量
                 '//----------------------------------------------------------------
-                Val_D12 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Su).Dan, .Fld(FKDef.FldID.DataCol.Su).Retu)
+                Val_D12 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
-                Val_D38 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Tan_Juryo).Dan, .Fld(FKDef.FldID.DataCol.Tan_Juryo).Retu)
-                Val_D18 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GenTanka).Dan, .Fld(FKDef.FldID.DataCol.GenTanka).Retu)    '//原単価
-                Val_D16 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiTanka).Dan, .Fld(FKDef.FldID.DataCol.GaiTanka).Retu)    '//外貨単価
-                Val_D13 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Juryo).Dan, .Fld(FKDef.FldID.DataCol.Juryo).Retu)
+                Val_D38 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
+                Val_D18 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)    '//原単価
+                Val_D16 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu)    '//外貨単価
+                Val_D13 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
 
                 '//----------------------------------------------------------------
                 '// 重量
@@ -216,8 +212,8 @@ Partial Public Class FRM_D21_001
                 AutoCalc_Jur(Val_D38, Val_D12, Val_D13)
                 ' Val_D13 now holds the weight from AutoCalc_Jur, and the amount calculation below
                 ' takes Val_D13. The weight therefore has to be derived before the amount, and the
-                ' Juryo cell is updated here to match.
-                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Juryo).Dan, .Fld(FKDef.FldID.DataCol.Juryo).Retu, Val_D13)
+                ' JUR cell is updated here to match.
+                Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu, Val_D13)
 
                 '//----------------------------------------------------------------
                 '// 金額
@@ -227,13 +223,13 @@ Partial Public Class FRM_D21_001
                     ' the foreign branch. Only Kin is written on this path, and GaiKin keeps
                     ' whatever it held.
                     AutoCalc_Kin(Val_D13, CD_HIN_CD, Val_D12, Val_D18, m_Sirsk.KNG_HSU_FL, Val_D19)
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Kin).Dan, .Fld(FKDef.FldID.DataCol.Kin).Retu, Val_D19)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, Val_D19)
                     Call SpdInput_On_Kin(PI_FirstRow, False)
                 Else
                     ' The foreign amount uses the foreign unit price and GAI_KIN_KETA from
                     ' m_Target. Kin is not touched on this path.
                     AutoCalc_GaiKin(Val_D13, CD_HIN_CD, Val_D12, Val_D16, m_Sirsk.KNG_HSU_FL, m_Target.GAI_KIN_KETA, Val_D17)
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiKin).Dan, .Fld(FKDef.FldID.DataCol.GaiKin).Retu, Val_D17)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu, Val_D17)
                     Call SpdInput_On_GaiKin(PI_FirstRow, False)
                 End If
 
@@ -291,37 +287,37 @@ Partial Public Class FRM_D21_001
                 '//-----------------------------------------
                 '//　伝票区分コード取得
                 '//-----------------------------------------
-                Dim CD_DenKbn As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.DenkuKbn).Dan, .Fld(FKDef.FldID.DataCol.DenkuKbn).Retu)
+                Dim CD_DenKbn As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 '//-----------------------------------------
-                '//　仕入先コード取得
+                '//　原単価区分取得
                 '//-----------------------------------------
-                Dim CD_SIRE_SAKI As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.SireCd).Dan, .Fld(FKDef.FldID.DataCol.SireCd).Retu)
+                Dim CD_SIRE_SAKI As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu)
 
                 '//-----------------------------------------
                 '//　商品コード取得
                 '//-----------------------------------------
-                Dim CD_HIN_CD As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.HinCd).Dan, .Fld(FKDef.FldID.DataCol.HinCd).Retu)
+                Dim CD_HIN_CD As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
-                Dim Val_D11 As Decimal = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Iri_S).Dan, .Fld(FKDef.FldID.DataCol.Iri_S).Retu)
+                Dim Val_D11 As Decimal = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan, .Fld(fldId.CASE_SUR).Retu)
 
                 '//-----------------------------------------
                 '//　数量
                 '//-----------------------------------------
-                Val_D12 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Su).Dan, .Fld(FKDef.FldID.DataCol.Su).Retu)
+                Val_D12 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
 
-                Dim Val_D38 As Decimal = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Tan_Juryo).Dan, .Fld(FKDef.FldID.DataCol.Tan_Juryo).Retu)
+                Dim Val_D38 As Decimal = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan, .Fld(fldId.Hin_TANI_JUR).Retu)
 
                 '//-----------------------------------------
                 '//　単価
                 '//-----------------------------------------
-                Val_D18 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GenTanka).Dan, .Fld(FKDef.FldID.DataCol.GenTanka).Retu)
-                Val_D16 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiTanka).Dan, .Fld(FKDef.FldID.DataCol.GaiTanka).Retu)
+                Val_D18 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
+                Val_D16 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu)
 
                 '//-----------------------------------------
                 '//　重量
                 '//-----------------------------------------
-                Val_D13 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Juryo).Dan, .Fld(FKDef.FldID.DataCol.Juryo).Retu)
+                Val_D13 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
 
                 '//----------------------------------------------------------------
                 '// 金額
@@ -331,11 +327,11 @@ Partial Public Class FRM_D21_001
                     ' not rederived from quantity and unit weight. A hand-entered weight therefore
                     ' drives the amount.
                     AutoCalc_Kin(Val_D13, CD_HIN_CD, Val_D12, Val_D18, m_Sirsk.KNG_HSU_FL, Val_D19)
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.Kin).Dan, .Fld(FKDef.FldID.DataCol.Kin).Retu, Val_D19)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan, .Fld(fldId.KIN).Retu, Val_D19)
                     Call SpdInput_On_Kin(PI_FirstRow, False)
                 Else
                     AutoCalc_GaiKin(Val_D13, CD_HIN_CD, Val_D12, Val_D16, m_Sirsk.KNG_HSU_FL, m_Target.GAI_KIN_KETA, Val_D17)
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiKin).Dan, .Fld(FKDef.FldID.DataCol.GaiKin).Retu, Val_D17)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_KIN).Dan, .Fld(fldId.GAI_KIN).Retu, Val_D17)
                     Call SpdInput_On_GaiKin(PI_FirstRow, False)
                 End If
 
@@ -386,7 +382,7 @@ Partial Public Class FRM_D21_001
                 '//-----------------------------------------
                 '//　伝票区分コード取得
                 '//-----------------------------------------
-                Dim CD_DenKbn As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.DenkuKbn).Dan, .Fld(FKDef.FldID.DataCol.DenkuKbn).Retu)
+                Dim CD_DenKbn As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
 
                 ' DenkuIdx is used to index m_DenkuHtu only when a price is fetched. An index
                 ' outside the array raises IndexOutOfRangeException there, before any cell is
@@ -394,17 +390,17 @@ Partial Public Class FRM_D21_001
                 Dim DenkuIdx As Integer = FK07.FK07_GetDenkuIdx(Me.m_DenkuHtu, CD_DenKbn)
 
                 '//-----------------------------------------
-                '//　仕入先コード取得
+                '//　原単価区分取得
                 '//-----------------------------------------
-                Dim CD_SIRE_SAKI As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.SireCd).Dan, .Fld(FKDef.FldID.DataCol.SireCd).Retu)
+                Dim CD_SIRE_SAKI As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_FL).Dan, .Fld(fldId.G_TANKA_FL).Retu)
 
                 '//-----------------------------------------
                 '//　商品コード取得
                 '//-----------------------------------------
-                Dim CD_HIN_CD As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.HinCd).Dan, .Fld(FKDef.FldID.DataCol.HinCd).Retu)
+                Dim CD_HIN_CD As String = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
 
-                Val_D18 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GenTanka).Dan, .Fld(FKDef.FldID.DataCol.GenTanka).Retu)    '//原単価
-                Val_D16 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiTanka).Dan, .Fld(FKDef.FldID.DataCol.GaiTanka).Retu)    '//外貨単価
+                Val_D18 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)    '//原単価
+                Val_D16 = GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu)    '//外貨単価
 
                 '//---------------------------------------------------
                 '//　単価取得
@@ -417,7 +413,7 @@ Partial Public Class FRM_D21_001
                         '//---------------------------------------------------
                         '//　原単価（内貨）
                         '//---------------------------------------------------
-                        FK08.GetSirTnk(Me.m_FK08SirTnkArg, CD_SIRE_SAKI, CD_HIN_CD, Val_D18, FKDef.genmKakerituYouhi.NotNeed)
+                        FK08.GetSirTnk(Me.m_FK08SirTnkArg, CD_HIN_CD, CD_SIRE_SAKI, Val_D18, FKDef.genmKakerituYouhi.NotNeed)
 
                         '//---------------------------------------------------
                         '//  「赤・通常伝区分」にて、単価＊(-1)
@@ -428,7 +424,7 @@ Partial Public Class FRM_D21_001
                         '//---------------------------------------------------
                         '//　原単価（外貨）
                         '//---------------------------------------------------
-                        FK08.GetSirTnk_Gai(Me.m_FK08SirTnkArg, CD_SIRE_SAKI, CD_HIN_CD, m_Target.TUKA_CD, m_Target.GAI_TANKA_KETA, Val_D16, FKDef.genmKakerituYouhi.NotNeed)
+                        FK08.GetSirTnk_Gai(Me.m_FK08SirTnkArg, CD_HIN_CD, CD_SIRE_SAKI, m_Target.TUKA_CD, m_Target.GAI_TANKA_KETA, Val_D16, FKDef.genmKakerituYouhi.NotNeed)
 
                         '//---------------------------------------------------
                         '//  「赤・通常伝区分」にて、単価＊(-1)
@@ -443,10 +439,10 @@ Partial Public Class FRM_D21_001
                 If m_Target.TUKA_CD = "JPY" Then
                     ' Without PI_GetTanka, this writes back the price just read, leaving the cell
                     ' unchanged before SpdInput_On_Tanka runs.
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GenTanka).Dan, .Fld(FKDef.FldID.DataCol.GenTanka).Retu, Val_D18)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu, Val_D18)
                     Call SpdInput_On_Tanka(PI_FirstRow, True)
                 Else
-                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(FKDef.FldID.DataCol.GaiTanka).Dan, .Fld(FKDef.FldID.DataCol.GaiTanka).Retu, Val_D16)
+                    Call SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan, .Fld(fldId.GAI_TANKA).Retu, Val_D16)
                     Call SpdInput_On_GaiTanka(PI_FirstRow, True)
                 End If
 

@@ -28,18 +28,18 @@ Partial Public Class FRM_D21_001
                 Return
             End If
 
-            W_UTanka = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.TANKA_TANI).Dan, m_SpdInfo.Fld(eSPDPOS.TANKA_TANI).Retu)
-            W_HstaniSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.HSTANI_SU).Dan, m_SpdInfo.Fld(eSPDPOS.HSTANI_SU).Retu)
-            W_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.NG_TANKA).Dan, m_SpdInfo.Fld(eSPDPOS.NG_TANKA).Retu)
-            W_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.SURYO).Dan, m_SpdInfo.Fld(eSPDPOS.SURYO).Retu)
+            W_UTanka = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu)
+            W_HstaniSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+            W_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu)
+            W_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
 
             AutoCalc_Kin(W_Suryo, W_UTanka, W_HstaniSu, W_Tanka, m_Sirsk.KNG_HSU_FL, W_Kingk)
             ' For JPY orders the price column mirrors the domestic unit price, so both cells hold
             ' the same value.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.TANKA).Dan, m_SpdInfo.Fld(eSPDPOS.TANKA).Retu, W_Tanka)
-            ' HONBEA_KIN must be written before calling SpdInput_On_Kin, which reads the amount
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, W_Tanka)
+            ' KIN must be written before calling SpdInput_On_Kin, which reads the amount
             ' back from this cell rather than taking it as an argument.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.HONBEA_KIN).Dan, m_SpdInfo.Fld(eSPDPOS.HONBEA_KIN).Retu, W_Kingk, W_UpdFL)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, W_Kingk, W_UpdFL)
 
             '金額を再計算する。
             SpdInput_On_Kin(PI_FirstRow, PI_RefreshTotal)
@@ -61,7 +61,7 @@ Partial Public Class FRM_D21_001
     End Sub
 
     ''' <summary>
-    ''' Recalculates a foreign-currency line from its foreign unit price in TANKA. JPY orders return
+    ''' Recalculates a foreign-currency line from its foreign unit price in GAI_TANKA. JPY orders return
     ''' at once and are handled by SpdInput_On_Tanka.
     ''' </summary>
     Private Sub SpdInput_On_GaiTanka(
@@ -81,10 +81,10 @@ Partial Public Class FRM_D21_001
                 Return
             End If
 
-            W_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.SURYO).Dan, m_SpdInfo.Fld(eSPDPOS.SURYO).Retu)
-            W_UTanka = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.TANKA_TANI).Dan, m_SpdInfo.Fld(eSPDPOS.TANKA_TANI).Retu)
-            W_HstaniSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.HSTANI_SU).Dan, m_SpdInfo.Fld(eSPDPOS.HSTANI_SU).Retu)
-            W_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.TANKA).Dan, m_SpdInfo.Fld(eSPDPOS.TANKA).Retu)
+            W_Suryo = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu)
+            W_UTanka = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu)
+            W_HstaniSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu)
+            W_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu)
 
             ' Domestic unit price is the foreign price times the rate, rounded to
             ' gKetaTANKA_SYOSU_DISP decimals as KNG_HSU_FL directs. For example, 12.5 × 150 =
@@ -92,10 +92,10 @@ Partial Public Class FRM_D21_001
             W_GaiTanka = If(txtRate.Value = 0, 0, CDec(Com07.COM07_RoundDecimal(W_Tanka * txtRate.Value, FK01.gKetaTANKA_SYOSU_DISP, m_Sirsk.KNG_HSU_FL, False)))
 
             AutoCalc_GaiKin(W_Suryo, W_UTanka, W_HstaniSu, W_Tanka, m_Sirsk.KNG_HSU_FL, m_Target.GAI_KIN_KETA, W_Kingk)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.NG_TANKA).Dan, m_SpdInfo.Fld(eSPDPOS.NG_TANKA).Retu, W_GaiTanka)
-            ' KINGAKU is written first because SpdInput_On_GaiKin reads the foreign amount back
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, m_SpdInfo.Fld(fldId.TANKA).Retu, W_GaiTanka)
+            ' GAI_KIN is written first because SpdInput_On_GaiKin reads the foreign amount back
             ' from this cell.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.KINGAKU).Dan, m_SpdInfo.Fld(eSPDPOS.KINGAKU).Retu, W_Kingk, W_UpdFL)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_KIN).Dan, m_SpdInfo.Fld(fldId.GAI_KIN).Retu, W_Kingk, W_UpdFL)
 
             '金額を再計算する。
             SpdInput_On_GaiKin(PI_FirstRow, PI_RefreshTotal)
@@ -115,7 +115,7 @@ Partial Public Class FRM_D21_001
 
     ''' <summary>
     ''' Computes the tax-inclusive and tax-exclusive amounts from the domestic amount and the rate
-    ''' already in ZEI_RT. This runs for every currency.
+    ''' already in ZEIRIT. This runs for every currency.
     ''' </summary>
     Private Sub SpdInput_On_Kin(
         ByVal PI_FirstRow As Integer,
@@ -129,19 +129,19 @@ Partial Public Class FRM_D21_001
         Dim W_ZeiRt As Integer
 
         Try
-            W_Kingk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.HONBEA_KIN).Dan, m_SpdInfo.Fld(eSPDPOS.HONBEA_KIN).Retu)
-            ' ZEI_RT is filled by SpdInput_On_Kazei, so a changed tax category affects tax only
+            W_Kingk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu)
+            ' ZEIRIT is filled by SpdInput_On_Kazei, so a changed tax category affects tax only
             ' after that routine has run.
-            W_ZeiRt = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.ZEI_RT).Dan, m_SpdInfo.Fld(eSPDPOS.ZEI_RT).Retu)
+            W_ZeiRt = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIRIT).Dan, m_SpdInfo.Fld(fldId.ZEIRIT).Retu)
 
             '消費税計算
             AutoCalc_LineZei(W_Kingk, m_Target.TAX_PROC_FL, m_Sirsk.TAX_HSU_FL, W_ZeiRt, W_Zeikom, W_Zeinuki)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.TAX_IN).Dan, m_SpdInfo.Fld(eSPDPOS.TAX_IN).Retu, W_Zeikom)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.TAX_EX).Dan, m_SpdInfo.Fld(eSPDPOS.TAX_EX).Retu, W_Zeinuki)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIOFF).Dan, m_SpdInfo.Fld(fldId.ZEIOFF).Retu, W_Zeikom)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEI).Dan, m_SpdInfo.Fld(fldId.ZEI).Retu, W_Zeinuki)
 
             '内貨の場合、金額と本貨金額は、同じ金額となる。
             If m_Target.TUKA_CD = "JPY" Then
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.KINGAKU).Dan, m_SpdInfo.Fld(eSPDPOS.KINGAKU).Retu, W_Kingk)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_KIN).Dan, m_SpdInfo.Fld(fldId.GAI_KIN).Retu, W_Kingk)
             End If
 
             '画面集計を呼び出す
@@ -183,11 +183,11 @@ Partial Public Class FRM_D21_001
 
             ' The domestic amount is rounded to whole units, e.g. 123.45 × 150 = 18517.5 becomes
             ' 18517 or 18518 depending on KNG_HSU_FL. A zero rate gives 0.
-            W_GaiKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.KINGAKU).Dan, m_SpdInfo.Fld(eSPDPOS.KINGAKU).Retu)
+            W_GaiKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_KIN).Dan, m_SpdInfo.Fld(fldId.GAI_KIN).Retu)
 
             '本貨金額を計算する
             W_HoneaKin = If(txtRate.Value = 0, 0, CDec(Com07.COM07_RoundDecimal(W_GaiKin * txtRate.Value, 0, m_Sirsk.KNG_HSU_FL, False)))
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.HONBEA_KIN).Dan, m_SpdInfo.Fld(eSPDPOS.HONBEA_KIN).Retu, W_HoneaKin, W_UpdFL)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, W_HoneaKin, W_UpdFL)
 
             '本貨金額変更→金額変更→消費税計算
             If W_UpdFL = True Then
@@ -227,12 +227,12 @@ Partial Public Class FRM_D21_001
 
         Try
             ' Trimmed so surrounding spaces are not part of the key passed to the rate lookup.
-            W_ZeiKbn = Trim(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.ZEI_KBN).Dan, m_SpdInfo.Fld(eSPDPOS.ZEI_KBN).Retu))
+            W_ZeiKbn = Trim(SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu))
             ' The rate is looked up for this category as of the tax base date, not today's date.
             W_ZeiRt = MDL_FK14.FK14_GetZeirit(m_KazeiAll, W_ZeiKbn, m_KjnDate.TaxKjnYmd)
 
             'In→Out
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(eSPDPOS.ZEI_RT).Dan, m_SpdInfo.Fld(eSPDPOS.ZEI_RT).Retu, W_ZeiRt, W_UpdFL)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIRIT).Dan, m_SpdInfo.Fld(fldId.ZEIRIT).Retu, W_ZeiRt, W_UpdFL)
 
             '消費税区分が変更された場合、消費税を再計算
             If W_UpdFL = True Then

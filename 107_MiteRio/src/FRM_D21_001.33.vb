@@ -637,7 +637,7 @@ Partial Public Class FRM_D21_001
 
 
                     '速伝起動
-                    If m_nSokudenType <> enmSokudenType.tsEtc Then
+                    If m_nSokudenType <> enmSokudenType.None Then
                         Sokuden_NoWait()
                     End If
 

@@ -72,10 +72,9 @@ Partial Public Class FRM_D21_001
 
         Try
             Select Case m_BgKousin.Result
-                Case bgKousinResult.OK, bgKousinResult.OKNoData
+                Case bgKousinResult.OK
                     ' AndAlso keeps the question from appearing unless every earlier condition
-                    ' holds. OKNoData does not qualify, so the delete offer appears only after a
-                    ' real copy-add insert.
+                    ' holds, so the delete offer appears only after a copy-add insert.
                     If m_BgKousin.TaskType = bgKousinType.DataInsert AndAlso _
                        m_bCopyAddExMode AndAlso _
                        m_BgKousin.Result = bgKousinResult.OK AndAlso _
@@ -100,8 +99,8 @@ Partial Public Class FRM_D21_001
                                 '追加モードに戻す
                                 Call SubChangeMode(MyMode.Add_1)
 
-                                ' Only OK, not OKNoData, carries the new slip's date forward and
-                                ' drops the active data number.
+                                ' OK carries the new slip's date forward and drops the active
+                                ' data number.
                                 If m_BgKousin.Result = bgKousinResult.OK Then
                                     '新規伝票日を更新
                                     m_KjnDate.DefaultDenYmd = m_HtuNew.DEN_YMD

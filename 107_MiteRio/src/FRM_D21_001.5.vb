@@ -24,7 +24,7 @@ Partial Public Class FRM_D21_001
     '******************************************************************************
     Private Sub txtHtuNo_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) _
                 Handles txtHtuNo.KeyDown
-        Dim CL_Htu As New List(Of FK03Htu.gtypFK03Htu)
+        Dim CL_Htu As New List(Of FK03Htu.HtuRecord)
         Select Case e.KeyCode
             Case Keys.Enter
                 Select Case Me.m_Mode

@@ -29,19 +29,19 @@ Partial Public Class FRM_D21_001
             Select Case e.KeyCode
                 Case Keys.Space, Keys.F4
                     Select Case CInt(txtEditorNum.Tag)
-                        Case enmTxtTypeTag.HyoujunTanka          '標準価格なら
+                        Case fldId.TANKA          '標準価格なら
                             ' If the side button is hidden, e.Handled stays False and the key
                             ' falls through to FncItiranKeyDown below.
                             If Me.txtEditorNum.SideButtons(0).Visible Then      'サイドボタン表示中なら
                                 e.Handled = True
                                 'デンクコードから伝票コードプレフィックス取得
-                                PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Retu)
+                                PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
                                 ' This index is used to read TANKA_FUGO from m_DenkuHtu after the
                                 ' lookup succeeds.
                                 PW_DenkuIdx = FK07_GetDenkuIdx(m_DenkuHtu, PW_DenkuCd)
                                 '商品コード取得
-                                PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Retu)
-                                PW_TankaFugo = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Retu)
+                                PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+                                PW_TankaFugo = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu)
                                 ' ユーザー別引当検索、ヒットレコードをリターンする
                                 If FK08.ShowSirTnkBox(Me, m_FK08SirTnkArg, PW_DenkuPrefix, PW_TankaFugo, o_tanka) = 0 Then
 
@@ -67,15 +67,15 @@ Partial Public Class FRM_D21_001
                             End If
 
                             '外注単価
-                        Case enmTxtTypeTag.GaityuuTanka         '外注単価なら
+                        Case fldId.GAI_TANKA         '外注単価なら
                             If Me.txtEditorNum.SideButtons(0).Visible Then      'サイドボタン表示中なら
                                 e.Handled = True
                                 'デンクコードから伝票コードプレフィックス取得
-                                PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Retu)
+                                PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
                                 PW_DenkuIdx = FK07_GetDenkuIdx(m_DenkuHtu, PW_DenkuCd)
                                 '商品コード取得
-                                PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Retu)
-                                PW_TankaFugo = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Retu)
+                                PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
+                                PW_TankaFugo = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu)
                                 ' 外注用単価検索、ヒットレコードをリターンする
                                 If FK08.ShowSirTnkBox_Gai(Me, m_FK08SirTnkArg, PW_DenkuPrefix, PW_TankaFugo, m_Target.TUKA_CD, m_Target.GAI_TANKA_KETA, o_tanka) = 0 Then
 
@@ -95,13 +95,13 @@ Partial Public Class FRM_D21_001
                 ' kinds open the same purchase price reference, keyed by the supplier code.
                 Case Keys.F3                              'F3キー(仕入単価参照)時
                     Select Case CInt(txtEditorNum.Tag)
-                        Case enmTxtTypeTag.HyoujunTanka          '標準価格なら
+                        Case fldId.TANKA          '標準価格なら
                             e.Handled = True
                             'デンクコードから伝票コードプレフィックス取得
-                            PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Retu)
+                            PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
                             PW_DenkuIdx = FK07_GetDenkuIdx(m_DenkuHtu, PW_DenkuCd)
                             '商品コード取得
-                            PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Retu)
+                            PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
                             ' 仕入単価参照、選択された単価と単価符号をリターンする
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim, PW_DenkuPrefix, m_Target.TUKA_CD, o_tanka, PW_TankaFugo) = 0 Then
 
@@ -112,19 +112,19 @@ Partial Public Class FRM_D21_001
                                     CellUpdateFromEditor(Nothing)
                                     Me.txtEditorNum.Modified = False
                                     '単価符号をセルに転送
-                                    SetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Retu, PW_TankaFugo, False)
+                                    SetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu, PW_TankaFugo, False)
                                     SpdInput_On_GTankaFl(PW_curDan, False, True)
                                 End If
 
                             End If
 
-                        Case enmTxtTypeTag.GaityuuTanka         '外注単価なら
+                        Case fldId.GAI_TANKA         '外注単価なら
                             e.Handled = True
                             'デンクコードから伝票コードプレフィックス取得
-                            PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.DenkuCd).Retu)
+                            PW_DenkuCd = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
                             PW_DenkuIdx = FK07_GetDenkuIdx(m_DenkuHtu, PW_DenkuCd)
                             '商品コード取得
-                            PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Retu)
+                            PW_DenkuPrefix = GetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu)
                             ' 仕入単価参照、選択された単価と単価符号をリターンする
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim, PW_DenkuPrefix, m_Target.TUKA_CD, o_tanka, PW_TankaFugo) = 0 Then
 
@@ -135,7 +135,7 @@ Partial Public Class FRM_D21_001
                                     CellUpdateFromEditor(Nothing)
                                     Me.txtEditorNum.Modified = False
                                     '単価符号をセルに転送
-                                    SetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.TankaFugo).Retu, PW_TankaFugo, False)
+                                    SetCellValue_String(spd1_Main, PW_curDan + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu, PW_TankaFugo, False)
                                     SpdInput_On_GTankaFl(PW_curDan, False, True)
                                 End If
 
@@ -150,13 +150,13 @@ Partial Public Class FRM_D21_001
                         If DirectCast(Me.txtEditorNum, EditBase).SelectedText = .Text Then
                             Select Case CInt(Me.txtEditorNum.Tag)
                                 '数量系入力時は外注マイナスは選択解除
-                                Case enmTxtTypeTag.Suryou, enmTxtTypeTag.Suuchi, enmTxtTypeTag.Tanka, enmTxtTypeTag.HyoujunTanka, enmTxtTypeTag.TankaHi
+                                Case fldId.SUR, fldId.JUR, fldId.TANKA, fldId.TANKA, fldId.KIN
                                     If .ValueSign <> ValueSignControl.None Then .ValueSign = ValueSignControl.None
 
-                                Case enmTxtTypeTag.GaityuuTanka, enmTxtTypeTag.GaityuuTankaHi
+                                Case fldId.GAI_TANKA, fldId.GAI_KIN
                                     If .ValueSign <> ValueSignControl.None Then .ValueSign = ValueSignControl.None
 
-                                Case enmTxtTypeTag.SyouhinCd
+                                Case fldId.HIN_CD
 
                             End Select
                         End If
@@ -167,16 +167,16 @@ Partial Public Class FRM_D21_001
                 Case Keys.Add, Keys.Oemplus                   ' +キー(ﾌﾟﾗｽ符号化)時
                     Select Case CInt(Me.txtEditorNum.Tag)
                         '数量系入力時は外注プラス符号、並数量系全てのプラスは選択解除
-                        Case enmTxtTypeTag.Suryou, enmTxtTypeTag.Suuchi, enmTxtTypeTag.Tanka, enmTxtTypeTag.HyoujunTanka, enmTxtTypeTag.TankaHi
+                        Case fldId.SUR, fldId.JUR, fldId.TANKA, fldId.TANKA, fldId.KIN
                             With txtEditorNum
                                 If .ValueSign <> ValueSignControl.None Then .ValueSign = ValueSignControl.None
 
                             End With
 
-                        Case enmTxtTypeTag.GaityuuTanka, enmTxtTypeTag.GaityuuTankaHi
+                        Case fldId.GAI_TANKA, fldId.GAI_KIN
                             If Me.txtEditorNum.ValueSign <> ValueSignControl.None Then Me.txtEditorNum.ValueSign = ValueSignControl.None
 
-                        Case enmTxtTypeTag.SyouhinCd
+                        Case fldId.HIN_CD
 
                     End Select
 
@@ -220,13 +220,10 @@ Partial Public Class FRM_D21_001
         'フィールドインデックス取得
         GetSpdFldIdx(m_SpdInfo, e.Row, e.Column, PW_Fld, PW_i)
 
-        ' PW_i is the record index that GetSpdFldIdx resolves from the clicked cell. The copy
-        ' button only marks the slip as changed.
+        ' PW_i is the record index that GetSpdFldIdx resolves from the clicked cell.
         Select Case PW_Fld
-            Case enmGSpdFldIdx.DelChk      '削除チェックなら
+            Case fldId.DelChk      '削除チェックなら
                 SpdInput_On_DelChk(PW_i)
-                ChangeKosinBtnStateToCanUse()           '変更なら更新ボタンを押せる状態にする
-            Case enmGSpdFldIdx.CopyBtn     'コピーボタンなら
                 ChangeKosinBtnStateToCanUse()           '変更なら更新ボタンを押せる状態にする
         End Select
 
@@ -343,7 +340,7 @@ Partial Public Class FRM_D21_001
             SpdReNumber()
 
             HideEditor(True)
-            ShowEditor(PW_dan + m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Dan, m_SpdInfo.Fld(enmGSpdFldIdx.SyouCd).Retu, True, False)
+            ShowEditor(PW_dan + m_SpdInfo.Fld(fldId.HIN_CD).Dan, m_SpdInfo.Fld(fldId.HIN_CD).Retu, True, False)
 
             RefreshTotal(-1)            'フッタ処理
             ChangeKosinBtnStateToCanUse()           '変更なら更新ボタンを押せる状態にする
@@ -574,7 +571,7 @@ Partial Public Class FRM_D21_001
             grpHd.Visible = Not grpHd.Visible
             If grpHd.Visible = True Then
                 Select Case m_Mode
-                    Case MyMode.None,
+                    Case MyMode.InitErr,
                             MyMode.Add_1,
                             MyMode.Edit_1,
                             MyMode.Delete_1

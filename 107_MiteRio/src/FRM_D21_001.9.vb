@@ -34,27 +34,27 @@ Partial Public Class FRM_D21_001
         Try
             PO_ErrMsg = ""
 
-            If SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg, False, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> ConstCls.RTN_NORMAL Then
+            If SpdComm.AddNamedStyle_CheckBox(spd1, C_STYLENAME_CHK, PO_ErrMsg, False, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> FK01.RTN_OK Then
                 Return -255
             End If
-            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> ConstCls.RTN_NORMAL Then
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Left, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> FK01.RTN_OK Then
                 Return -255
             End If
-            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_MID, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> ConstCls.RTN_NORMAL Then
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_MID, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> FK01.RTN_OK Then
                 Return -255
             End If
-            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_RIGHT, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> ConstCls.RTN_NORMAL Then
+            If SpdComm.AddNamedStyle_Text(spd1, C_STYLENAME_TEXT_RIGHT, PO_ErrMsg, 255, True, FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> FK01.RTN_OK Then
                 Return -255
             End If
 
-            If SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg, FarPoint.Win.Spread.CellType.DateTimeFormat.LongDate, True, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> ConstCls.RTN_NORMAL Then
+            If SpdComm.AddNamedStyle_DateTime(spd1, C_STYLENAME_YMD, PO_ErrMsg, FarPoint.Win.Spread.CellType.DateTimeFormat.LongDate, True, FarPoint.Win.Spread.CellHorizontalAlignment.Center, FarPoint.Win.Spread.CellVerticalAlignment.Center) <> FK01.RTN_OK Then
                 Return -255
             End If
             ' Amounts use 0 decimals and a range of ±99,999,999,999 (11 digits), wider than any
             ' quantity or price style.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_KIN, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
 
@@ -62,52 +62,52 @@ Partial Public Class FRM_D21_001
             ' False here, unlike the amount style.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, True, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
             ' This uses the same arguments as styNum except the flag after PO_ErrMsg (False
             ' instead of True) and LeadingZero.No.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_INTEGER_HIDE_ZERO, 0, -999999999.0, 999999999.0, False, PO_ErrMsg, False, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.No) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
             ' Decimal places are read from FK01.gKetaSUR_SYOSU_DISP when this runs, so that
             ' setting has to be loaded before the styles are built. The range is ±9,999,999.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_SUR, FK01.gKetaSUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
             '# 2023.10.18I 数量改修対応 Start ############
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_JUR, FK01.gKetaJUR_SYOSU_DISP, -9999999.0, 9999999.0, True, PO_ErrMsg, True, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
             '# 2023.10.18I #############################
 
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
             ' The arguments are the same as styTanka, but it is registered under its own name, so
             ' changing styTanka leaves GAI_TANKA cells untouched.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GAI_TANKA, FK01.gKetaTANKA_SYOSU_DISP, -999999999.0, 999999999.0, True, PO_ErrMsg, True, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
             ' The arguments are the same as styKin, registered under its own name for GAI_KIN.
             If SpdComm.AddNamedStyle_Currency(spd1, C_STYLENAME_GAI_KIN, 0, -99999999999.0, 99999999999.0, True, PO_ErrMsg, True, True, True, _
                                               FarPoint.Win.Spread.CellHorizontalAlignment.Right, FarPoint.Win.Spread.CellVerticalAlignment.Center, FarPoint.Win.Spread.CellType.LeadingZero.Yes) _
-                                                                                                                                                        <> ConstCls.RTN_NORMAL Then
+                                                                                                                                                        <> FK01.RTN_OK Then
                 Return -255
             End If
 
             '　　正常終了
-            Return ConstCls.RTN_NORMAL
+            Return FK01.RTN_OK
 
         Catch ex As Exception
             ' A StackTrace taken inside the catch has this method as frame 0. The message
@@ -147,10 +147,10 @@ Partial Public Class FRM_D21_001
                 .ColCnt_Dsp = 0                     '列数（仮）
                 .ColCnt_All = 0
 
-                ' Ids below FIELD_CNT are laid out on screen. Ids FIELD_CNT to FIELD_CNT_ALL - 1
+                ' Ids below Count_Dsp are laid out on screen. Ids Count_Dsp to Count_All - 1
                 ' are hidden helper fields placed after them.
-                .FldCnt_Dsp = fldId.FIELD_CNT
-                .FldCnt_All = fldId.FIELD_CNT_ALL
+                .FldCnt_Dsp = fldId.Count_Dsp
+                .FldCnt_All = fldId.Count_All
 
                 ' There is one slot per fldId value, indexed by the enum value itself. A gap in
                 ' the ids, or an id with no Case below, ends in the Case Else error.
@@ -164,7 +164,7 @@ Partial Public Class FRM_D21_001
             Dim sh As Integer
             Dim i As Integer
 
-            For sh = 0 To fldId.FIELD_CNT - 1
+            For sh = 0 To fldId.Count_Dsp - 1
                 With m_SpdInfo.Fld(sh)
                     .Initialize()
                     .Nm = CType(sh, fldId).ToString
@@ -173,14 +173,14 @@ Partial Public Class FRM_D21_001
                     ' again brings them back until that runs again.
                     .IsDisp = True
                     .IsSkip = False
-                    ' This defaults to False. Only KIKAKU, ZAIKO_SBT_NAME, KEIRYOU_TANI,
-                    ' NISUGATA_TANI and ZAIKO_SBT_FLG set it True.
+                    ' This defaults to False. Only DENKU_RM, HIN_CD, BIKOU,
+                    ' BIKOU2 and CHECK_MK set it True.
                     .CanEditAsNewRow = False
 
                     ' Each cell sits at (Retu, Dan). Some columns use only one row; for example,
                     ' columns 4, 6, 11 and 12 hold a field in Dan 1 only.
                     Select Case sh
-                        Case fldId.SEL
+                        Case fldId.DelChk
                             .Retu = 0
                             .Dan = 0
                             ' RowSpan 2 makes the selection checkbox fill both rows of the record
@@ -190,14 +190,14 @@ Partial Public Class FRM_D21_001
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
 
-                        Case fldId.KIKAKU
+                        Case fldId.DENKU_RM
                             .Retu = 1
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.MINOU_TITLE
+                        Case fldId.NYUUKA_RM
                             .Retu = 1
                             .Dan = 1
                             .IsSkip = True
@@ -205,83 +205,83 @@ Partial Public Class FRM_D21_001
                             ' New rows show this fixed label in the lower row of column 1.
                             .ValueAsNewRow = "未納"
 
-                        Case fldId.ZAIKO_SBT_NAME
+                        Case fldId.HIN_CD
                             .Retu = 2
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.ZAIKO_SBT_TITLE_ALL
+                        Case fldId.HIN_NM1
                             .Retu = 2
                             .Dan = 1
                             ' This spans columns 2 and 3 of the lower row, which is why column 3
-                            ' holds KIKAKU_TITLE1 in the upper row only.
+                            ' holds KIKAKU in the upper row only.
                             .ColSpan = 2
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.KIKAKU_TITLE1
+                        Case fldId.KIKAKU
                             .Retu = 3
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAIKO_U_TITLE
+                        Case fldId.NOUKI_YMD
                             .Retu = 4
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAIKO_SOUKO_NAME
+                        Case fldId.SOUKO_CD
                             .Retu = 5
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAIKO_SOUKO_TITLE
+                        Case fldId.SOUKO_RM
                             .Retu = 5
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAIKO_TANI_TITLE
+                        Case fldId.G_TANKA_FL
                             .Retu = 6
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT_MID
                             .ValueAsNewRow = ""
 
-                        Case fldId.IRISU_CASE
+                        Case fldId.IRI_SUR
                             .Retu = 7
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.IRISU_NAME_CASE
+                        Case fldId.CASE_SUR
                             .Retu = 7
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAI_JUR
+                        Case fldId.JUR
                             .Retu = 8
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAI_U_FREE_1_NAME
+                        Case fldId.JUR_TANI_NM
                             .Retu = 9
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAI_SUR_TOTAL_TITLE
+                        Case fldId.SUR
                             .Retu = 8
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAI_U_FREE_1_TITLE
+                        Case fldId.TANI_NM
                             .Retu = 9
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -299,39 +299,39 @@ Partial Public Class FRM_D21_001
                             .CellStyleNm = C_STYLENAME_GAI_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAI_TANKA_AFTER
+                        Case fldId.TANKA
                             .Retu = 11
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TANKA
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAI_KIN_AFTER
+                        Case fldId.KIN
                             .Retu = 12
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.KEIRYOU_TANI
+                        Case fldId.BIKOU
                             .Retu = 13
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.NISUGATA_TANI
+                        Case fldId.BIKOU2
                             .Retu = 13
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
                             .CanEditAsNewRow = True
 
-                        Case fldId.IRISU_TITLE
+                        Case fldId.JYU_NO
                             .Retu = 14
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                             .ValueAsNewRow = ""
 
-                        Case fldId.IRISU_VALUE
+                        Case fldId.JLINE_NO
                             .Retu = 14
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
@@ -339,14 +339,14 @@ Partial Public Class FRM_D21_001
                             ' fields around it.
                             .ValueAsNewRow = 0
 
-                        Case fldId.ZAIKO_SBT_FLG
+                        Case fldId.CHECK_MK
                             .Retu = 15
                             .Dan = 0
                             .CellStyleNm = C_STYLENAME_CHK
                             .ValueAsNewRow = False
                             .CanEditAsNewRow = True
 
-                        Case fldId.ZAIKO_SBT_KANJI
+                        Case fldId.KAZEI_RM
                             .Retu = 15
                             .Dan = 1
                             .CellStyleNm = C_STYLENAME_TEXT
@@ -360,7 +360,7 @@ Partial Public Class FRM_D21_001
                             Return -255
                     End Select
 
-                    ' For example, ZAIKO_SBT_TITLE_ALL gives 2 + 2 = 4. ColCnt_All is kept equal
+                    ' For example, HIN_NM1 gives 2 + 2 = 4. ColCnt_All is kept equal
                     ' to ColCnt_Dsp here so the hidden fields start right after the last visible
                     ' column.
                     If .Retu + .ColSpan > m_SpdInfo.ColCnt_Dsp Then
@@ -378,7 +378,7 @@ Partial Public Class FRM_D21_001
 
             ' Hidden fields fill Dan 0 and then Dan 1 of a column before moving right. If
             ' ColCnt_Dsp is 16, the first three land at (16,0), (16,1) and (17,0).
-            For i = fldId.FIELD_CNT To fldId.FIELD_CNT_ALL - 1
+            For i = fldId.Count_Dsp To fldId.Count_All - 1
                 DanForHideFld += 1
                 If DanForHideFld > 1 Then
                     DanForHideFld = 0
@@ -398,90 +398,90 @@ Partial Public Class FRM_D21_001
                     Select Case i
 
                         '# 2019.10.15A ##########################################
-                        Case fldId.IRISUCHI_IRI_SUR_back
+                        Case fldId.HMEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.IRISUCHI_IRI_JUR_back
+                        Case fldId.JDATA_NO
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.IRISUCHI_IRI_NUM_back
+                        Case fldId.JMEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.KEIRYOU_TANI_back
+                        Case fldId.DENKU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.IrisuchiZaiSoukoCode
+                        Case fldId.Sou_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.IRISU_back
+                        Case fldId.KAZEI_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAIKO_SBT_FLG_back
+                        Case fldId.ZEIRIT
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
                             '# ######################################################
 
-                        Case fldId.ZAI_SUR_back
+                        Case fldId.ZEIOFF
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAI_KIN_AFTER_back
+                        Case fldId.ZEI
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.NISUGATA_TANI_back
+                        Case fldId.HIN_SYU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAIKO_U_FREE_1_CODE_back
-                            .CellStyleNm = C_STYLENAME_TEXT      ' w_ZAI_U_FREE_1_CODEがCHARのため
+                        Case fldId.HIN_SYU_BNR
+                            .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.ZAI_TANKA_AFTER_back
+                        Case fldId.Hin_SYOKEIHI_FL
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.ZAI_JUR_back
+                        Case fldId.Hin_TANI_JUR
                             .CellStyleNm = C_STYLENAME_JUR
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAI_KIN_back
+                        Case fldId.Hin_HIRI_SUR
                             .CellStyleNm = C_STYLENAME_KIN
                             .ValueAsNewRow = 0D
 
-                        Case fldId.ZAIKO_YOUHI_back
+                        Case fldId.Hin_ZAIKO_YOUHI
                             .CellStyleNm = C_STYLENAME_INTEGER
                             ' New rows start with the NotNeed value of FKDef.genmZaikoYouhi, held
                             ' in an integer-style cell.
                             .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
 
-                        Case fldId.ZAIKO_SOUKO_CODE_back
+                        Case fldId.Hin_JIGYOU_CD
                             .CellStyleNm = C_STYLENAME_TEXT
                             .ValueAsNewRow = ""
 
-                        Case fldId.SIR_NYUKA_FLG_back
+                        Case fldId.NYUUKA_FL
 
                             .CellStyleNm = C_STYLENAME_INTEGER
                             ' New rows start with the Mi value of FKDef.genmNyuukaFl, held in an
                             ' integer-style cell.
                             .ValueAsNewRow = FKDef.genmNyuukaFl.Mi
 
-                        Case fldId.IRISUCHI_IRI_SUR
+                        Case fldId.NyuukaCnt
                             .CellStyleNm = C_STYLENAME_SUR
                             .ValueAsNewRow = 0
 
 
-                        Case fldId.GamenHozonSur
+                        Case fldId.DOUJIHTU_JDATA_NO
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
-                        Case fldId.IrisuchiGamenHozonSur
+                        Case fldId.DOUJIHTU_JMEI_SEQ
                             .CellStyleNm = C_STYLENAME_INTEGER
                             .ValueAsNewRow = 0
 
@@ -501,7 +501,7 @@ Partial Public Class FRM_D21_001
                 End With
             Next
             '　　正常終了
-            Return ConstCls.RTN_NORMAL
+            Return FK01.RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -547,7 +547,7 @@ Partial Public Class FRM_D21_001
             ' the string above as well.
             CtlDef.SetShortcuts(Me, GcShortcut1, lstControlNames.ToArray, False)
 
-            Return ConstCls.RTN_NORMAL
+            Return FK01.RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -573,7 +573,7 @@ Partial Public Class FRM_D21_001
             PO_ErrMsg = ""
 
             '　規格名称
-            With m_SpdInfo.Fld(fldId.KIKAKU_TITLE1)                      '項目名
+            With m_SpdInfo.Fld(fldId.KIKAKU)                      '項目名
                 ' Header cells are addressed by the field's (Dan, Retu), so SetSpdInfo must have
                 ' filled m_SpdInfo before this runs.
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = FK01.gstrKIKAKU_TITLE
@@ -583,7 +583,7 @@ Partial Public Class FRM_D21_001
             If FK01.gunyUSE_SOUKO <> FKDef.genmKyokaKbn.Ari Then
                 ' Any value other than Ari, including an unset one, is treated as not using
                 ' warehouses.
-                With m_SpdInfo.Fld(fldId.ZAIKO_SOUKO_TITLE)                         '項目名
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)                         '項目名
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -592,21 +592,21 @@ Partial Public Class FRM_D21_001
                 End With
                 ' The name field and the hidden code field only lose IsYuko. Their IsDisp and
                 ' IsSkip stay as SetSpdInfo left them.
-                m_SpdInfo.Fld(fldId.ZAIKO_SOUKO_NAME).IsYuko = False
-                m_SpdInfo.Fld(fldId.IrisuchiZaiSoukoCode).IsYuko = False
+                m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko = False
+                m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).IsYuko = False
             End If
 
             ' Any value other than Ari hides both rows of column 7, and their header text is
             ' cleared too.
             If FK01.gunyUSE_IRISU_CASE <> FKDef.genmKyokaKbn.Ari Then         '入数ケース
-                With m_SpdInfo.Fld(fldId.IRISU_CASE)                        '項目名
+                With m_SpdInfo.Fld(fldId.IRI_SUR)                        '項目名
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
 
-                With m_SpdInfo.Fld(fldId.IRISU_NAME_CASE)                           '項目名
+                With m_SpdInfo.Fld(fldId.CASE_SUR)                           '項目名
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
@@ -629,7 +629,7 @@ Partial Public Class FRM_D21_001
                     m_sZaikoSurFormat = FK01.gstrFmtSurSyosuDisp
             End Select
 
-            Return ConstCls.RTN_NORMAL
+            Return FK01.RTN_OK
 
         Catch ex As Exception
             Dim st As New StackTrace()

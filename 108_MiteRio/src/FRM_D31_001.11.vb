@@ -191,9 +191,10 @@ Partial Public Class FRM_D31_001
             End If
 
 
-            Call SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, EditorType)
+            Dim wFirstRow As Integer
+            Call SpdComm2.GetSpdFldIdx(m_SpdInfo, m_curRow, m_curCol, EditorType, wFirstRow)
 
-            ' Most cases open an editor only when this is True. Shiire_Cd and ITEM_Cd still show a
+            ' Most cases open an editor only when this is True. HIN_CD and SOUKO_CD still show a
             ' read-only editor on a locked cell.
             EditorEnabled = SpdComm.GetCellState_Editable(spd1_Main, m_curRow, m_curCol)
 
@@ -204,24 +205,24 @@ Partial Public Class FRM_D31_001
             Dim m_Retu_Dan As Integer = m_curRow - (m_curRow Mod m_SpdInfo.DanSuu)
             '適用区分
             Dim m_ShityoKbn_Tekiyou As String = ""
-            ' ShitireKbn and Shiire_NaibuCd are read from the same record as the current cell.
+            ' DENKU_CD and HDATA_NO are read from the same record as the current cell.
             ' Several cases below depend on them.
-            With m_SpdInfo.Fld(FRM_D31_001.FieldIdx_col.ShitireKbn)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 m_ShityoKbn_Tekiyou = SpdComm.GetCellValue_String(spd1_Main, m_Retu_Dan + .Dan, .Retu)
             End With
             '売上コード(内部コード)
             Dim m_ShiireCd_Tekiyou As Integer
-            With m_SpdInfo.Fld(FRM_D31_001.FieldIdx_col.Shiire_NaibuCd)
+            With m_SpdInfo.Fld(fldId.HDATA_NO)
                 m_ShiireCd_Tekiyou = SpdComm.GetCellValue_Integer(spd1_Main, m_Retu_Dan + .Dan, .Retu)
             End With
 
 
             ' txtEditorStr_Cd, txtEditorStr_Nm and txtEditorNum are shared by many fields, and the
             ' settings from the last field stay on them. Each case must therefore set every
-            ' property its field relies on. Denp_YMD, TANI and ShiireKawase_KazeFl only pick their
+            ' property its field relies on. SELL_BY_YMD, TANI_NM and KAZEI_RM only pick their
             ' editor and leave its settings as they are.
             Select Case EditorType
-                Case FieldIdx_col.DenNum
+                Case fldId.HTU_NO
 
                     If EditorEnabled = True Then
 
@@ -242,7 +243,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.Denku
+                Case fldId.DENKU_RM
                     If EditorEnabled = True Then
 
                         ' This first resets the Denku list for m_Target.GENKAKE_FL. When a Shiire
@@ -264,12 +265,12 @@ Partial Public Class FRM_D31_001
                         m_curEditor = cboEditor_Denku
                     End If
 
-                Case FieldIdx_col.Shiire_Cd
+                Case fldId.HIN_CD
 
                     ' The Shiire code is shown whenever the field is valid and displayed, even in
                     ' a locked cell. In that case it is read-only and has no button.
-                    If m_SpdInfo.Fld(FieldIdx_col.Shiire_Cd).IsYuko = True AndAlso _
-                                  m_SpdInfo.Fld(FieldIdx_col.Shiire_Cd).IsDisp = True Then
+                    If m_SpdInfo.Fld(fldId.HIN_CD).IsYuko = True AndAlso _
+                                  m_SpdInfo.Fld(fldId.HIN_CD).IsDisp = True Then
 
                         With txtEditorStr_Cd
 
@@ -292,7 +293,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.ShiireCdMei
+                Case fldId.HIN_NM1
                     If EditorEnabled = True Then
 
                         With txtEditorStr_Nm
@@ -317,7 +318,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.ShiireCdMeiNonlink
+                Case fldId.KIKAKU
                     If EditorEnabled = True Then
 
                         With txtEditorStr_Nm
@@ -336,14 +337,14 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.ITEM_Cd
+                Case fldId.SOUKO_CD
                     Dim ITEM_DenkuKbn As FKDef.genmLotFl
-                    With m_SpdInfo.Fld(FieldIdx_col.KIHON_LOT_KBN)
+                    With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                         ITEM_DenkuKbn = CType(SpdComm.GetCellValue_Integer(spd1_Main, m_Retu_Dan + .Dan, .Retu), FKDef.genmLotFl)
                     End With
 
-                    If m_SpdInfo.Fld(FieldIdx_col.ITEM_Cd).IsYuko = True AndAlso _
-                                  m_SpdInfo.Fld(FieldIdx_col.ITEM_Cd).IsDisp = True Then
+                    If m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko = True AndAlso _
+                                  m_SpdInfo.Fld(fldId.SOUKO_CD).IsDisp = True Then
 
                         With txtEditorStr_Cd
 
@@ -370,17 +371,17 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.SURYO_KetuCdBangou
+                Case fldId.LOT_NO
                     Dim KetuCdBangou_lotkubun As Integer
-                    With m_SpdInfo.Fld(FieldIdx_col.KIHON_LOT_KBN)
+                    With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                         KetuCdBangou_lotkubun = SpdComm.GetCellValue_Integer(spd1_Main, m_Retu_Dan + .Dan, .Retu)
                     End With
 
-                    ' The lot-number editor is offered only when the record's KIHON_LOT_KBN cell
+                    ' The lot-number editor is offered only when the record's Hin_LOT_FL cell
                     ' is 1. Any other value leaves m_curEditor as Nothing.
                     If KetuCdBangou_lotkubun = 1 Then
-                        If EditorEnabled = True AndAlso m_SpdInfo.Fld(FieldIdx_col.SURYO_KetuCdBangou).IsYuko = True AndAlso _
-                            m_SpdInfo.Fld(FieldIdx_col.SURYO_KetuCdBangou).IsDisp = True Then
+                        If EditorEnabled = True AndAlso m_SpdInfo.Fld(fldId.LOT_NO).IsYuko = True AndAlso _
+                            m_SpdInfo.Fld(fldId.LOT_NO).IsDisp = True Then
 
 
                             With txtEditorStr_Cd
@@ -408,17 +409,17 @@ Partial Public Class FRM_D31_001
                     End If
 
 
-                Case FieldIdx_col.Denp_YMD
+                Case fldId.SELL_BY_YMD
                     If EditorEnabled = True Then
                         m_curEditor = txtEditorYmd
                     End If
 
-                Case FieldIdx_col.Tuuka
+                Case fldId.G_TANKA_FL
 
                     If EditorEnabled = True Then
                         With txtEditorStr_Nm
 
-                            ' Tuuka takes exactly one character, with IME off and no button.
+                            ' G_TANKA_FL takes exactly one character, with IME off and no button.
                             .MaxLength = 1
                             .ContentAlignment = ContentAlignment.MiddleCenter
                             .Format = "A"
@@ -434,7 +435,7 @@ Partial Public Class FRM_D31_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case FieldIdx_col.Soko_Cd
+                Case fldId.IRI_SUR
                     If EditorEnabled = True Then
 
                         With txtEditorNum
@@ -449,11 +450,11 @@ Partial Public Class FRM_D31_001
                         m_curEditor = txtEditorNum
 
                     End If
-                Case FieldIdx_col.BasyoNo
+                Case fldId.CASE_SUR
                     If EditorEnabled = True Then
 
                         With txtEditorNum
-                            ' BasyoNo allows negative values, with five integer digits and no
+                            ' CASE_SUR allows negative values, with five integer digits and no
                             ' decimals.
                             .orgMinValue = -99999
                             .orgMaxValue = 99999
@@ -467,7 +468,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.ShouhinNum
+                Case fldId.JUR
                     If EditorEnabled = True Then
 
                         With txtEditorNum
@@ -485,7 +486,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.SuuNum
+                Case fldId.SUR
                     If EditorEnabled = True Then
 
                         With txtEditorNum
@@ -501,7 +502,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.TANI
+                Case fldId.TANI_NM
                     If EditorEnabled = True Then
 
                         cboEditor_Tani.ImeMode = ImeMode.Hiragana
@@ -510,7 +511,7 @@ Partial Public Class FRM_D31_001
                         m_curEditor = cboEditor_Tani
                     End If
 
-                Case FieldIdx_col.TANKA
+                Case fldId.TANKA
                     If EditorEnabled = True Then
 
                         With txtEditorNum
@@ -530,7 +531,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.KINGAKU
+                Case fldId.KIN
                     If EditorEnabled = True Then
 
                         '****容量不足暫定対応****
@@ -549,7 +550,7 @@ Partial Public Class FRM_D31_001
                         m_curEditor = txtEditorNum
                     End If
 
-                Case FieldIdx_col.GAI_TANKA
+                Case fldId.GAI_TANKA
                     If EditorEnabled = True Then
 
                         With txtEditorNum
@@ -568,7 +569,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.GAI_KIN
+                Case fldId.GAI_KIN
                     If EditorEnabled = True Then
 
                         '****容量不足暫定対応****
@@ -585,7 +586,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.Bikou
+                Case fldId.BIKOU
                     If EditorEnabled = True Then
 
                         FK07.FK07_SetBikouLst(m_Bikou, cboEditor_Bikou, strErr, "", True)
@@ -596,7 +597,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.KouteiMei
+                Case fldId.BIKOU2
                     If EditorEnabled = True Then
                         With txtEditorStr_Nm
 
@@ -613,7 +614,7 @@ Partial Public Class FRM_D31_001
                         m_curEditor = txtEditorStr_Nm
                     End If
 
-                Case FieldIdx_col.ShiireKawase_KazeFl
+                Case fldId.KAZEI_RM
                     If EditorEnabled = True Then
 
                         m_curEditor = cboEditor_Kazei
@@ -621,7 +622,7 @@ Partial Public Class FRM_D31_001
 
                     End If
 
-                Case FieldIdx_col.TorihikiNum
+                Case fldId.JYU_NO
                     If EditorEnabled = True Then
 
                         With txtEditorStr_Cd

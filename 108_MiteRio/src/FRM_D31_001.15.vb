@@ -573,7 +573,7 @@ Partial Public Class FRM_D31_001
             '--------------------------------------------
 
             ''## 計上済みか？
-            chkKeijoFl.Checked = (PI_HdNew.KEIJO_FL And CBool(FKDef.genmKeijoFl.KjnZumi))
+            chkKeijoFl.Checked = (PI_HdNew.KEIJO_FL And CBool(FKDef.genmKeijoFl.Sumi))
 
             '## 伝票日付
             txtDenYmd.Text = PI_HdNew.DEN_YMD

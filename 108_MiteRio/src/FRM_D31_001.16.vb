@@ -277,9 +277,9 @@ Partial Public Class FRM_D31_001
                 ' other code returns with the message set by GetDenpyoLst.
                 Work = Me.m_clsSir.GetDenpyoLst(udtSirHd, PO_ErrMsg, True)
                 Select Case Work
-                    Case CLS_MAIN_01.DB_ERR_KEISAN_ZERO
+                    Case Com01Def.Com01Err.Inv
                         '検索の結果、0件なら何もしない
-                    Case CLS_MAIN_01.DB_ERR_OK
+                    Case Com01Def.Com01Err.Ok
                         '入力した伝票Noのデータが存在したためワーニングとする
 
                         If MessageBox.Show("入力された伝票Noは既に存在していますが、" + vbCrLf _
@@ -336,7 +336,7 @@ Partial Public Class FRM_D31_001
                         '問題なし
                     Else
                         PO_FocusCtl = Me.txtSirskCd
-                        If Work = CLS_MAIN_01.DB_ERR_KEISAN_ZERO Then
+                        If Work = Com01Def.Com01Err.Inv Then
                             PO_ErrMsg = "入力された仕入先コードは存在しません。"
                         End If
                         GoTo ErrCheck_Add_1_Exit
@@ -348,14 +348,14 @@ Partial Public Class FRM_D31_001
                     Me.txtSirskCd.Modified = False
 
                     '都度支払の場合「支払時外税」は選択不可
-                    If Me.m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso Me.m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.SiharaiTi Then
+                    If Me.m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso Me.m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                         PO_FocusCtl = Me.cboTaxProcFl
                         PO_ErrMsg = "指定された仕入先は締切形式が都度支払のため、税処理区分を支払時外税にすることはできません。"
                         GoTo ErrCheck_Add_1_Exit
                     End If
 
                     With Me.m_Target
-                        If .TAX_PROC_FL = FKDef.genmTaxProcFl.SiharaiTi Then
+                        If .TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                             '税処理区分が支払時外税の場合は、現金取引は現金伝票にリダイレクトされるため掛取引固定となっている
 
                             If Me.m_Sirsk.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
@@ -404,7 +404,7 @@ Partial Public Class FRM_D31_001
 
                     If Work <> 0 Then
                         PO_FocusCtl = Me.txtJyuNo
-                        If Work = CLS_MAIN_01.DB_ERR_KEISAN_ZERO Then
+                        If Work = Com01Def.Com01Err.Inv Then
                             PO_ErrMsg = "入力された受注Noは存在しません。"
                         End If
 
@@ -417,7 +417,7 @@ Partial Public Class FRM_D31_001
                         PO_FocusCtl = Me.txtJyuNo
                         ' DB_ERR_KEISAN_ZERO from MakeSirData_From_JyuData means the sales order
                         ' has no lines left to purchase.
-                        If Work = CLS_MAIN_01.DB_ERR_KEISAN_ZERO Then
+                        If Work = Com01Def.Com01Err.Inv Then
                             PO_ErrMsg = "指定された受注伝票には、仕入対象となる明細がありません。"
                         End If
 
@@ -435,7 +435,7 @@ Partial Public Class FRM_D31_001
 
                 If Work <> 0 Then
                     PO_FocusCtl = Me.txtHtuNo
-                    If Work = CLS_MAIN_01.DB_ERR_KEISAN_ZERO Then
+                    If Work = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "入力された発注Noは存在しません。"
                     End If
                     GoTo ErrCheck_Add_1_Exit
@@ -464,7 +464,7 @@ Partial Public Class FRM_D31_001
 
                     ' DB_ERR_KEISAN_ZERO here means the supplier on the order no longer exists in
                     ' the master.
-                    If Work = CLS_MAIN_01.DB_ERR_KEISAN_ZERO Then
+                    If Work = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "システムエラーです。" & vbCrLf & vbCrLf & _
                                     "指定発注伝票の仕入先コード（" & udtHtuHd.SIRSK_CD & "）が仕入先マスタから削除されているため、" & vbCrLf & _
                                     "処理を続行できません"
@@ -477,14 +477,14 @@ Partial Public Class FRM_D31_001
                 Me.txtSirskCd.Modified = False
 
                 '都度支払の場合「支払時外税」は選択不可
-                If Me.m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso Me.m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.SiharaiTi Then
+                If Me.m_Sirsk.SIME_TYPE = FKDef.genmSimeType.Tudo AndAlso Me.m_Target.TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                     PO_FocusCtl = Me.cboTaxProcFl
                     PO_ErrMsg = "指定された仕入先は締切形式が都度支払のため、税処理区分を支払時外税にすることはできません。"
                     GoTo ErrCheck_Add_1_Exit
                 End If
 
                 With Me.m_Target
-                    If .TAX_PROC_FL = FKDef.genmTaxProcFl.SiharaiTi Then
+                    If .TAX_PROC_FL = FKDef.genmTaxProcFl.SeiqSoto Then
                         '税処理区分が支払時外税の場合は、現金取引は現金伝票にリダイレクトされるため掛取引固定となっている
 
                         If udtHtuHd.GENKAKE_FL = FKDef.genmGenKakeFl.Cash Then
@@ -521,7 +521,7 @@ Partial Public Class FRM_D31_001
                     PO_FocusCtl = Me.txtHtuNo
                     ' DB_ERR_KEISAN_ZERO means every line of the purchase order has already been
                     ' received.
-                    If Work = CLS_MAIN_01.DB_ERR_KEISAN_ZERO Then
+                    If Work = Com01Def.Com01Err.Inv Then
                         PO_ErrMsg = "指定された発注伝票は全行入荷済みです。"
                     End If
                     GoTo ErrCheck_Add_1_Exit
@@ -529,7 +529,7 @@ Partial Public Class FRM_D31_001
 
             End If
 
-            RtnVal = CLS_MAIN_01.DB_ERR_OK
+            RtnVal = Com01Def.Com01Err.Ok
 
         Catch ex As Exception
             With New System.Diagnostics.StackTrace

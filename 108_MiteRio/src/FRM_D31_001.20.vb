@@ -45,12 +45,12 @@ Partial Public Class FRM_D31_001
             With m_SpdInfo
                 If PI_IsTukaChanged Then
                     ' 親修正時のため行単位の書式再設定
-                    With .Fld(gColHD_D31_S.D31_SIR_GAITANKA)
+                    With .Fld(fldId.GAI_TANKA)
                         ' Only the cell types on the first line get the new decimal places taken
                         ' from m_Target.
                         CType(spd1_Main.Cells(0 + .Dan, .Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = m_Target.GAI_TANKA_KETA
                     End With
-                    With .Fld(gColHD_D31_S.D31_SIR_GAIKIN)
+                    With .Fld(fldId.GAI_KIN)
                         CType(spd1_Main.Cells(0 + .Dan, .Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = m_Target.GAI_KIN_KETA
                     End With
                 End If
@@ -60,21 +60,21 @@ Partial Public Class FRM_D31_001
                 ' With intLast 5 and DanSuu 2, intRow takes the values 0, 2 and 4.
                 For intRow = 0 To intLast - .DanSuu + 1 Step .DanSuu
                     '仕入残更新？　（ユーザーオーバーライドによる固定）
-                    With .Fld(gColHD_D31_S.D31_SIR_ZANKBN)
+                    With .Fld(fldId.DelChk)
                         blnKanri = SpdComm.GetCellValue_Boolean(spd1_Main, intRow + .Dan, .Retu)
                     End With
                     '伝区
-                    With .Fld(gColHD_D31_S.D31_SIR_DENKU)
+                    With .Fld(fldId.DENKU_CD)
                         strDen = SpdComm.GetCellValue_String(spd1_Main, intRow + .Dan, .Retu)
                     End With
                     'インデックス
                     intDenIdx = FK07_GetDenkuIdx(m_DenkuSir, strDen)
                     '仕入品番
-                    With .Fld(gColHD_D31_S.D31_SIR_CD)
+                    With .Fld(fldId.HIN_CD)
                         strSiyou = SpdComm.GetCellValue_String(spd1_Main, intRow + .Dan, .Retu)
                     End With
                     Dim strFAC As String
-                    With .Fld(gColHD_D31_S.D31_SIR_FAC)
+                    With .Fld(fldId.G_TANKA_FL)
                         strFAC = SpdComm.GetCellValue_String(spd1_Main, intRow + .Dan, .Retu)
                     End With
 
@@ -85,8 +85,8 @@ Partial Public Class FRM_D31_001
                             ' The master price's own sign is dropped and the denku's TANKA_FUGO
                             ' sign is applied. For example, 500 with TANKA_FUGO -1 becomes -500.
                             decTanka = Math.Abs(decTanka) * m_DenkuSir(intDenIdx).TANKA_FUGO
-                            SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(gColHD_D31_S.D31_SIR_TANKA).Dan,
-                                                                     .Fld(gColHD_D31_S.D31_SIR_TANKA).Retu, decTanka, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(fldId.TANKA).Dan,
+                                                                     .Fld(fldId.TANKA).Retu, decTanka, False)
                         End If
 
                         ' Runs for every line even when the currency is unchanged, so amounts are
@@ -99,8 +99,8 @@ Partial Public Class FRM_D31_001
                             ' Same sign rule for the foreign-currency unit price: Math.Abs(price)
                             ' times TANKA_FUGO.
                             decGaiTanka = Math.Abs(decGaiTanka) * m_DenkuSir(intDenIdx).TANKA_FUGO
-                            SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(gColHD_D31_S.D31_SIR_GAITANKA).Dan,
-                                                                     .Fld(gColHD_D31_S.D31_SIR_GAITANKA).Retu, decGaiTanka, False)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, intRow + .Fld(fldId.GAI_TANKA).Dan,
+                                                                     .Fld(fldId.GAI_TANKA).Retu, decGaiTanka, False)
                         End If
 
                         SpdInput_On_GaiTanka(intRow, False)

@@ -59,7 +59,7 @@ Partial Public Class FRM_D31_001
                 ' show stock without this slip. Only rows for this warehouse and item with a
                 ' nonzero LOT_RENBAN count. Only the first lot with that LOT_RENBAN is changed,
                 ' and both actual and effective quantities drop.
-                Case MyMode.Edit, MyMode.Add, MyMode.Copy, MyMode.QuickEdit
+                Case MyMode.Edit_1, MyMode.Add_1, MyMode.Add_2, MyMode.QuickEditWithAutoUnload
                     Dim i, j As Integer
                     For i = 0 To m_SirOld.Bd.Count - 1
                         If m_SirOld.Bd(i).SOUKO_CD = PI_SoukoCd AndAlso m_SirOld.Bd(i).HIN_CD = PI_HinCd AndAlso _
@@ -82,7 +82,7 @@ Partial Public Class FRM_D31_001
             Select Case m_Mode
                 ' QuickEdit passes both this block and the one above, so the saved quantities are
                 ' removed first and the sheet's current quantities take their place.
-                Case MyMode.QuickAdd, MyMode.QuickEdit, MyMode.QuickEditWithAutoUnload
+                Case MyMode.Edit_2, MyMode.QuickEditWithAutoUnload
                     Dim sLastRow As Integer = spd1_Main.RowCount - 1
                     ' When rows may be added, the last DanSuu rows are left out of the walk.
                     If m_GamenKyoka.RowAdd = True Then
@@ -101,18 +101,18 @@ Partial Public Class FRM_D31_001
                         ' s1Dan takes 0, 2, 4 and 6, and rows 8 to 9 are not read.
                         For s1Dan = 0 To sLastRow - .DanSuu + 1 Step .DanSuu
 
-                            s1_State = GetCellValue_Boolean(spd1_Main, s1Dan + .Fld(HD.STAT_GYO).Dan, .Fld(HD.STAT_GYO).Retu)
-                            s2_HinCd = GetCellValue_String(spd1_Main, s1Dan + .Fld(MS.HIN_CD).Dan, .Fld(MS.HIN_CD).Retu)
-                            s3_SoukoCd = GetCellValue_String(spd1_Main, s1Dan + .Fld(MS.NOU_SOUKO_CD).Dan, .Fld(MS.NOU_SOUKO_CD).Retu)
-                            s6_LotNo = GetCellValue_String(spd1_Main, s1Dan + .Fld(MS.LOT_NO).Dan, .Fld(MS.LOT_NO).Retu)
-                            s5_LotRenban = GetCellValue_String(spd1_Main, s1Dan + .Fld(MS.LOT_RENBAN).Dan, .Fld(MS.LOT_RENBAN).Retu)
-                            s9_SellByYmd = GetCellValue_Date(spd1_Main, s1Dan + .Fld(MS.SELL_BY_YMD).Dan, .Fld(MS.SELL_BY_YMD).Retu)
-                            s10_LotYmd = GetCellValue_String(spd1_Main, s1Dan + .Fld(MS.LOT_YMD).Dan, .Fld(MS.LOT_YMD).Retu)
-                            s7_LotRm1 = GetCellValue_String(spd1_Main, s1Dan + .Fld(MS.BIKOU).Dan, .Fld(MS.BIKOU).Retu)
-                            s8_LotRm2 = GetCellValue_String(spd1_Main, s1Dan + .Fld(MS.BIKOU2).Dan, .Fld(MS.BIKOU2).Retu)
-                            s11_Sur = GetCellValue_Decimal(spd1_Main, s1Dan + .Fld(MS.NOU_SUR).Dan, .Fld(MS.NOU_SUR).Retu)
-                            s12_Jur = GetCellValue_Decimal(spd1_Main, s1Dan + .Fld(MS.NOU_JUR).Dan, .Fld(MS.NOU_JUR).Retu)
-                            s13_Gentanka = GetCellValue_Decimal(spd1_Main, s1Dan + .Fld(MS.GENTANKA).Dan, .Fld(MS.GENTANKA).Retu)
+                            s1_State = GetCellValue_Boolean(spd1_Main, s1Dan + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                            s2_HinCd = GetCellValue_String(spd1_Main, s1Dan + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                            s3_SoukoCd = GetCellValue_String(spd1_Main, s1Dan + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                            s6_LotNo = GetCellValue_String(spd1_Main, s1Dan + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu)
+                            s5_LotRenban = GetCellValue_String(spd1_Main, s1Dan + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu)
+                            s9_SellByYmd = GetCellValue_Date(spd1_Main, s1Dan + .Fld(fldId.SELL_BY_YMD).Dan, .Fld(fldId.SELL_BY_YMD).Retu)
+                            s10_LotYmd = GetCellValue_String(spd1_Main, s1Dan + .Fld(fldId.LOT_IN_YMD).Dan, .Fld(fldId.LOT_IN_YMD).Retu)
+                            s7_LotRm1 = GetCellValue_String(spd1_Main, s1Dan + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)
+                            s8_LotRm2 = GetCellValue_String(spd1_Main, s1Dan + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu)
+                            s11_Sur = GetCellValue_Decimal(spd1_Main, s1Dan + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                            s12_Jur = GetCellValue_Decimal(spd1_Main, s1Dan + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
+                            s13_Gentanka = GetCellValue_Decimal(spd1_Main, s1Dan + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
 
                             ' Only rows whose STAT_GYO cell is False, for the same item and
                             ' warehouse, and with a lot number typed in, are added.
@@ -258,12 +258,12 @@ Exit_Function:
             With m_SpdInfo
 
 
-                MSTemp.HIN_CD = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(MS.HIN_CD).Dan, .Fld(MS.HIN_CD).Retu)
-                MSTemp.HIN_NM1 = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(MS.HIN_NM1).Dan, .Fld(MS.HIN_NM1).Retu)
-                MSTemp.HIN_NM2 = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(MS.HIN_NM2).Dan, .Fld(MS.HIN_NM2).Retu)
-                MSTemp.SOUKO_CD = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(MS.NOU_SOUKO_CD).Dan, .Fld(MS.NOU_SOUKO_CD).Retu)
-                MSTemp.SOUKO_RM = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(MS.NOU_SOUKO_RM).Dan, .Fld(MS.NOU_SOUKO_RM).Retu)
-                s_NOU_LOT_RENBAN = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(MS.LOT_RENBAN).Dan, .Fld(MS.LOT_RENBAN).Retu)
+                MSTemp.HIN_CD = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                MSTemp.HIN_NM1 = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan, .Fld(fldId.HIN_NM1).Retu)
+                MSTemp.HIN_NM2 = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan, .Fld(fldId.KIKAKU).Retu)
+                MSTemp.SOUKO_CD = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, .Fld(fldId.SOUKO_CD).Retu)
+                MSTemp.SOUKO_RM = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, .Fld(fldId.SOUKO_RM).Retu)
+                s_NOU_LOT_RENBAN = GetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu)
 
             End With
 

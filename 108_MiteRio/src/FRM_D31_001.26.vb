@@ -17,51 +17,51 @@ Partial Public Class FRM_D31_001
             '内部処理
             'スプレッド項目の属性設定
             With m_SpdInfo
-                With .Fld(D31SPREAD.TANKA)
+                With .Fld(fldId.TANKA)
                     ' Each line spans DanSuu sheet rows, so a field sits at PI_RowPos + Dan. The
                     ' cast expects a currency cell here; otherwise it throws into the handler
                     ' below.
                     CType(spd1_Main.Cells(PI_RowPos + .Dan, .Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = m_Target.GAI_TANKA_KETA
                 End With
-                With .Fld(D31SPREAD.KINGAKU)
+                With .Fld(fldId.KIN)
                     CType(spd1_Main.Cells(PI_RowPos + .Dan, .Retu).CellType, FarPoint.Win.Spread.CellType.CurrencyCellType).DecimalPlaces = m_Target.GAI_KIN_KETA
                 End With
                 Dim intRtn As Integer
                 ' A blank or all-space code falls back to the initial category at m_nInitDenkuIdx.
                 If PI_DenkuCd.Trim() <> "" Then
                     intRtn = FK07.FK07_GetDenkuIdx(m_DenkuSir, PI_DenkuCd)
-                    With .Fld(D31SPREAD.DENKU_CD)
-                        spd1_Main.SetCellValue_String(PI_RowPos + .Dan, .Retu, m_DenkuSir(intRtn).DENKU_CD)
+                    With .Fld(fldId.DENKU_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Dan, .Retu, m_DenkuSir(intRtn).DENKU_CD)
                     End With
-                    With .Fld(D31SPREAD.DENKU_RM)
-                        spd1_Main.SetCellValue_String(PI_RowPos + .Dan, .Retu, m_DenkuSir(intRtn).DENKU_RM)
+                    With .Fld(fldId.DENKU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Dan, .Retu, m_DenkuSir(intRtn).DENKU_RM)
                     End With
                 Else
-                    With .Fld(D31SPREAD.DENKU_CD)
-                        spd1_Main.SetCellValue_String(PI_RowPos + .Dan, .Retu, m_DenkuSir(m_nInitDenkuIdx).DENKU_CD)
+                    With .Fld(fldId.DENKU_CD)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Dan, .Retu, m_DenkuSir(m_nInitDenkuIdx).DENKU_CD)
                     End With
-                    With .Fld(D31SPREAD.DENKU_RM)
-                        spd1_Main.SetCellValue_String(PI_RowPos + .Dan, .Retu, m_DenkuSir(m_nInitDenkuIdx).DENKU_RM)
+                    With .Fld(fldId.DENKU_RM)
+                        SpdComm.SetCellValue_String(spd1_Main, PI_RowPos + .Dan, .Retu, m_DenkuSir(m_nInitDenkuIdx).DENKU_RM)
                     End With
                 End If
 
                 '新規追加行
                 If m_Target.HDATA_NO <> 0 Then                      'V1.4.2①
-                    With .Fld(D31SPREAD.KEIJYOU)
-                        spd1_Main.SetCellState_Editable(PI_RowPos + .Dan, .Retu, True)
+                    With .Fld(fldId.CHECK_MK)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, True)
                     End With
                 End If
 
                 '削除チェック可？
                 If m_GamenKyoka.RowDel AndAlso PI_RowPos < spd1_Main.RowCount - .DanSuu Then
-                    With .Fld(D31SPREAD.DEL_CHK)
+                    With .Fld(fldId.DelChk)
                         spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = False
-                        spd1_Main.SetCellState_Editable(PI_RowPos + .Dan, .Retu, True)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, True)
                     End With
                 Else
-                    With .Fld(D31SPREAD.DEL_CHK)
+                    With .Fld(fldId.DelChk)
                         spd1_Main.Cells(PI_RowPos + .Dan, .Retu).Locked = True
-                        spd1_Main.SetCellState_Editable(PI_RowPos + .Dan, .Retu, False)
+                        SpdComm.SetCellState_Editable(spd1_Main, PI_RowPos + .Dan, .Retu, False)
                     End With
                 End If
             End With
@@ -173,22 +173,22 @@ Partial Public Class FRM_D31_001
                 ' The delete check sits on the line's first row plus its Dan offset. When it is
                 ' set, every column right of it is locked on all DanSuu rows; with PI_FirstRow 4
                 ' and DanSuu 2, that is rows 4 and 5.
-                If spd1_Main.GetCellValue_Boolean(PI_FirstRow + .Fld(D31SPREAD.DEL_CHK).Dan, .Fld(D31SPREAD.DEL_CHK).Retu) = True Then
+                If SpdComm.GetCellValue_Boolean(spd1_Main, PI_FirstRow + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu) = True Then
                     For i As Integer = PI_FirstRow To PI_FirstRow + .DanSuu - 1
-                        For j As Integer = .Fld(D31SPREAD.DEL_CHK).Retu + 1 To .ColCnt_Dsp - 1
-                            spd1_Main.SetCellState_Editable(i, j, False)
+                        For j As Integer = .Fld(fldId.DelChk).Retu + 1 To .ColCnt_Dsp - 1
+                            SpdComm.SetCellState_Editable(spd1_Main, i, j, False)
                         Next
 
                     Next
                     '残額再計算なし  V1.13.1.0
-                    With m_SpdInfo.Fld(D31SPREAD.ZEI_CALC)
+                    With m_SpdInfo.Fld(fldId.ZEI)
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = True
                     End With
                     '削除行は灰色表示
-                    spd1_Main.Cells(PI_FirstRow, .Fld(D31SPREAD.DEL_CHK).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor 'V1.18.0⑤
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = SpdComm.spdDeathRowBackColor 'V1.18.0⑤
                 Else
                     ' Restores the locked colour before the line's own cell states are reapplied.
-                    spd1_Main.Cells(PI_FirstRow, .Fld(D31SPREAD.DEL_CHK).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
+                    spd1_Main.Cells(PI_FirstRow, .Fld(fldId.DelChk).Retu + 1, PI_FirstRow + .DanSuu - 1, .ColCnt_Dsp - 1).BackColor = CtlDef.lockedBackColor
                     SpdSetCellState_OneLine(PI_FirstRow)
                 End If
 

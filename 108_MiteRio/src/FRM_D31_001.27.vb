@@ -28,7 +28,7 @@ Partial Public Class FRM_D31_001
         ' never copied as it is.
         Dim DENKU_CD As String                                                  ' 伝区コード
         Dim DenkuIdx As Integer                                                 ' 伝区IDX
-        ' The tax rate for the line's tax code at the tax base date. It is written to the ZEI_KBN
+        ' The tax rate for the line's tax code at the tax base date. It is written to the ZEIRIT
         ' cell.
         Dim Zeiritsu As Integer                                                 ' 税率
 
@@ -118,122 +118,122 @@ Partial Public Class FRM_D31_001
 
                 ' ヘッダー情報
                 '発注データ№のセット
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.DATA_NO).Dan _
-                                                      , .Fld(SpdDefault.DATA_NO).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HDATA_NO).Dan _
+                                                      , .Fld(fldId.HDATA_NO).Retu _
                                                       , PI_MeiHLineNoInput.Hd_HDATA_NO, False)
 
                 ' 発注No（頭のゼロを保持）
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HTU_NO).Dan _
-                                                      , .Fld(SpdDefault.HTU_NO).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HTU_NO).Dan _
+                                                      , .Fld(fldId.HTU_NO).Retu _
                                                       , PI_MeiHLineNoInput.Hd_HTU_NO, False)
                 '共同仕入区分
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.CNTER_KBN).Dan _
-                                                      , .Fld(SpdDefault.CNTER_KBN).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HCNTER).Dan _
+                                                      , .Fld(fldId.HCNTER).Retu _
                                                       , PI_MeiHLineNoInput.Hd_CNTER, False)
 
                 'SEQ
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HMEI_SEQ).Dan _
-                                                      , .Fld(SpdDefault.HMEI_SEQ).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HMEI_SEQ).Dan _
+                                                      , .Fld(fldId.HMEI_SEQ).Retu _
                                                       , PI_MeiHLineNoInput.HMEI_SEQ, False)
 
-                ' LINE_NO
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.LINE_NO).Dan _
-                                                      , .Fld(SpdDefault.LINE_NO).Retu _
+                ' HLINE_NO
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HLINE_NO).Dan _
+                                                      , .Fld(fldId.HLINE_NO).Retu _
                                                       , CStr(PI_MeiHLineNoInput.LINE_NO), False)
                 ' 伝区コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.DENKU_CD).Dan _
-                                                      , .Fld(SpdDefault.DENKU_CD).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_CD).Dan _
+                                                      , .Fld(fldId.DENKU_CD).Retu _
                                                       , DENKU_CD, False)
 
                 ' 伝区名
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.DENKU_RM).Dan _
-                                                      , .Fld(SpdDefault.DENKU_RM).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.DENKU_RM).Dan _
+                                                      , .Fld(fldId.DENKU_RM).Retu _
                                                       , m_DenkuSir(DenkuIdx).DENKU_RM, False)
 
                 ' 納品区分
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.NOUHIN_KBN).Dan _
-                                                      , .Fld(SpdDefault.NOUHIN_KBN).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.NYUUKA_FL).Dan _
+                                                      , .Fld(fldId.NYUUKA_FL).Retu _
                                                       , 1, False)
 
                 ' The warehouse cells are written only when warehouses are in use. Otherwise the
                 ' row keeps its previous warehouse values.
                 If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
                     ' 倉庫コード
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.SOUKO_CD).Dan _
-                                                          , .Fld(SpdDefault.SOUKO_CD).Retu _
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan _
+                                                          , .Fld(fldId.SOUKO_CD).Retu _
                                                           , PI_MeiHLineNoInput.SOUKO_CD, False)
                     ' 倉庫名
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.SOUKO_RM).Dan _
-                                                          , .Fld(SpdDefault.SOUKO_RM).Retu _
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan _
+                                                          , .Fld(fldId.SOUKO_RM).Retu _
                                                           , PI_MeiHLineNoInput.SOUKO_RM, False)
 
                     ' 倉庫事業所コード
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.Soukoujigyoushocode).Dan _
-                                                          , .Fld(SpdDefault.Soukoujigyoushocode).Retu _
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_JIGYOU_CD).Dan _
+                                                          , .Fld(fldId.Sou_JIGYOU_CD).Retu _
                                                           , PI_MeiHLineNoInput.Sou_JIGYOU_CD, False)
                 End If
                 ' 品名コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HIN_CD).Dan _
-                                                      , .Fld(SpdDefault.HIN_CD).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_CD).Dan _
+                                                      , .Fld(fldId.HIN_CD).Retu _
                                                       , PI_MeiHLineNoInput.HIN_CD, False)
 
                 ' 品名1
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HIN_NM1).Dan _
-                                                      , .Fld(SpdDefault.HIN_NM1).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_NM1).Dan _
+                                                      , .Fld(fldId.HIN_NM1).Retu _
                                                       , PI_MeiHLineNoInput.HIN_NM1, False)
 
                 ' 規格
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.KIKAKU).Dan _
-                                                      , .Fld(SpdDefault.KIKAKU).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KIKAKU).Dan _
+                                                      , .Fld(fldId.KIKAKU).Retu _
                                                       , PI_MeiHLineNoInput.KIKAKU, False)
 
                 ' 品事業所コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.hinjigyoushocode).Dan _
-                                                      , .Fld(SpdDefault.hinjigyoushocode).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_JIGYOU_CD).Dan _
+                                                      , .Fld(fldId.Hin_JIGYOU_CD).Retu _
                                                       , PI_MeiHLineNoInput.Hin_JIGYOU_CD, False)
 
                 ' ロット区分
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HIN_LOT_FL).Dan _
-                                                      , .Fld(SpdDefault.HIN_LOT_FL).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_LOT_FL).Dan _
+                                                      , .Fld(fldId.Hin_LOT_FL).Retu _
                                                       , PI_MeiHLineNoInput.Hin_LOT_FL, False)
 
                 ' 諸掛区分
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.SYOKEIHI_KBN).Dan _
-                                                      , .Fld(SpdDefault.SYOKEIHI_KBN).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_SYOKEIHI_FL).Dan _
+                                                      , .Fld(fldId.Hin_SYOKEIHI_FL).Retu _
                                                       , PI_MeiHLineNoInput.Hin_SYOKEIHI_FL, False)
 
                 ' 自社単位
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.TANI_JUR).Dan _
-                                                      , .Fld(SpdDefault.TANI_JUR).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_TANI_JUR).Dan _
+                                                      , .Fld(fldId.Hin_TANI_JUR).Retu _
                                                       , PI_MeiHLineNoInput.Hin_TANI_JUR, False)
 
                 ' 自社比率
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HIN_HIRI_SUR).Dan _
-                                                      , .Fld(SpdDefault.HIN_HIRI_SUR).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_HIRI_SUR).Dan _
+                                                      , .Fld(fldId.Hin_HIRI_SUR).Retu _
                                                       , PI_MeiHLineNoInput.Hin_HIRI_SUR, False)
 
                 ' 残高管理
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.ZAIKO_YOUHI).Dan _
-                                                      , .Fld(SpdDefault.ZAIKO_YOUHI).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.Hin_ZAIKO_YOUHI).Dan _
+                                                      , .Fld(fldId.Hin_ZAIKO_YOUHI).Retu _
                                                       , PI_MeiHLineNoInput.Hin_ZAIKO_YOUHI, False)
 
                 '品種コード
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HIN_SYU_CD).Dan _
-                                                      , .Fld(SpdDefault.HIN_SYU_CD).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_CD).Dan _
+                                                      , .Fld(fldId.HIN_SYU_CD).Retu _
                                                       , PI_MeiHLineNoInput.HIN_SYU_CD, False)
                 '品種区分
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.HIN_SYU_BNR).Dan _
-                                                      , .Fld(SpdDefault.HIN_SYU_BNR).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.HIN_SYU_BNR).Dan _
+                                                      , .Fld(fldId.HIN_SYU_BNR).Retu _
                                                       , PI_MeiHLineNoInput.HIN_SYU_BNR, False)
 
                 ' 課税区分CD
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.KAZEI_CD).Dan _
-                                                      , .Fld(SpdDefault.KAZEI_CD).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_CD).Dan _
+                                                      , .Fld(fldId.KAZEI_CD).Retu _
                                                       , PI_MeiHLineNoInput.KAZEI_CD, False)
 
                 ' 課税区分名
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.KAZEI_RM).Dan _
-                                                      , .Fld(SpdDefault.KAZEI_RM).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.KAZEI_RM).Dan _
+                                                      , .Fld(fldId.KAZEI_RM).Retu _
                                                       , PI_MeiHLineNoInput.KAZEI_RM, False)
 
 
@@ -243,21 +243,21 @@ Partial Public Class FRM_D31_001
                 Gaka_Jur = PI_MeiHLineNoInput.JUR - PI_MeiHLineNoInput.NyuukaJur
 
                 ' 重量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.JUR).Dan _
-                                                      , .Fld(SpdDefault.JUR).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.JUR).Dan _
+                                                      , .Fld(fldId.JUR).Retu _
                                                       , Gaka_Jur, False)
 
                 ' 総数量計算
                 Gaka_Sur = PI_MeiHLineNoInput.SUR - PI_MeiHLineNoInput.NyuukaSur
 
                 ' 総数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.SOU_SUR).Dan _
-                                                      , .Fld(SpdDefault.SOU_SUR).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.SUR).Dan _
+                                                      , .Fld(fldId.SUR).Retu _
                                                       , Gaka_Sur, False)
 
                 ' 生単価フラグ
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.G_TANKA_FL).Dan _
-                                                      , .Fld(SpdDefault.G_TANKA_FL).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.G_TANKA_FL).Dan _
+                                                      , .Fld(fldId.G_TANKA_FL).Retu _
                                                       , PI_MeiHLineNoInput.G_TANKA_FL, False)
 
                 ' 入数を使用する場合
@@ -267,8 +267,8 @@ Partial Public Class FRM_D31_001
 
                     ' The per-case and case-count cells are written only when the case-count
                     ' feature is enabled. Otherwise those cells keep whatever they held.
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.IRI_SUR).Dan _
-                                                          , .Fld(SpdDefault.IRI_SUR).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.IRI_SUR).Dan _
+                                                          , .Fld(fldId.IRI_SUR).Retu _
                                                           , Iri_Sur, False)
                     '本数を逆算計算し、セットする
                     If Iri_Sur <> 0 Then
@@ -278,102 +278,102 @@ Partial Public Class FRM_D31_001
                         Rate = Com07.COM07_RoundDecimal((Gaka_Sur / Iri_Sur), FK01.gKetaSUR_SYOSU_CALC, m_Sirsk.KNG_HSU_FL, False)
                     End If
 
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.SUR).Dan _
-                                                       , .Fld(SpdDefault.SUR).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.CASE_SUR).Dan _
+                                                       , .Fld(fldId.CASE_SUR).Retu _
                                                        , Rate, False)
                 End If
 
                 ' 単位
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.TANI_NM).Dan _
-                                                       , .Fld(SpdDefault.TANI_NM).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.TANI_NM).Dan _
+                                                       , .Fld(fldId.TANI_NM).Retu _
                                                        , PI_MeiHLineNoInput.TANI_NM, False)
                 '重量単位
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.JUR_TANI).Dan _
-                                                       , .Fld(SpdDefault.JUR_TANI).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.JUR_TANI_NM).Dan _
+                                                       , .Fld(fldId.JUR_TANI_NM).Retu _
                                                        , PI_MeiHLineNoInput.Hin_JUR_TANI_NM, False)
                 ' 備考1
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.BIKOU).Dan _
-                                                       , .Fld(SpdDefault.BIKOU).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU).Dan _
+                                                       , .Fld(fldId.BIKOU).Retu _
                                                        , PI_MeiHLineNoInput.BIKOU, False)
 
                 ' 備考2
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.BIKOU2).Dan _
-                                                       , .Fld(SpdDefault.BIKOU2).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.BIKOU2).Dan _
+                                                       , .Fld(fldId.BIKOU2).Retu _
                                                        , PI_MeiHLineNoInput.BIKOU2, False)
 
 
                 ' 発注データNo(生)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.JDATA_NO).Dan _
-                                                      , .Fld(SpdDefault.JDATA_NO).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JDATA_NO).Dan _
+                                                      , .Fld(fldId.JDATA_NO).Retu _
                                                       , PI_MeiHLineNoInput.JDATA_NO, False)
 
                 ' 発注№(生)
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(SpdDefault.JYU_NO).Dan _
-                                                      , .Fld(SpdDefault.JYU_NO).Retu _
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.JYU_NO).Dan _
+                                                      , .Fld(fldId.JYU_NO).Retu _
                                                       , PI_MeiHLineNoInput.JYU_NO, False)
 
                 ' 発注明細SEQ(生)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.JMEI_SEQ).Dan _
-                                                      , .Fld(SpdDefault.JMEI_SEQ).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JMEI_SEQ).Dan _
+                                                      , .Fld(fldId.JMEI_SEQ).Retu _
                                                       , PI_MeiHLineNoInput.JMEI_SEQ, False)
 
                 ' 発注行№(生)
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.JLINE_NO).Dan _
-                                                      , .Fld(SpdDefault.JLINE_NO).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.JLINE_NO).Dan _
+                                                      , .Fld(fldId.JLINE_NO).Retu _
                                                       , PI_MeiHLineNoInput.JLINE_NO, False)
 
                 ' 税区分（税率）
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.ZEI_KBN).Dan _
-                                                      , .Fld(SpdDefault.ZEI_KBN).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.ZEIRIT).Dan _
+                                                      , .Fld(fldId.ZEIRIT).Retu _
                                                       , Zeiritsu, False)
 
                 ' 入荷回数（生）
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(SpdDefault.NyuukaCnt).Dan _
-                                                      , .Fld(SpdDefault.NyuukaCnt).Retu _
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(fldId.NyuukaCnt_Other).Dan _
+                                                      , .Fld(fldId.NyuukaCnt_Other).Retu _
                                                       , PI_MeiHLineNoInput.NyuukaCnt, False)
 
                 ' 入荷数量（生）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.NyuukaSur).Dan _
-                                                      , .Fld(SpdDefault.NyuukaSur).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NyuukaSur_Other).Dan _
+                                                      , .Fld(fldId.NyuukaSur_Other).Retu _
                                                       , PI_MeiHLineNoInput.NyuukaSur, False)
 
                 ' 入荷重量（生）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.NyuukaJur).Dan _
-                                                      , .Fld(SpdDefault.NyuukaJur).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NyuukaJur_Other).Dan _
+                                                      , .Fld(fldId.NyuukaJur_Other).Retu _
                                                       , PI_MeiHLineNoInput.NyuukaJur, False)
 
                 ' 入荷金額（生）
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.NyuukaKin).Dan _
-                                                      , .Fld(SpdDefault.NyuukaKin).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.NyuukaKin_Other).Dan _
+                                                      , .Fld(fldId.NyuukaKin_Other).Retu _
                                                       , PI_MeiHLineNoInput.NyuukaKin, False)
 
                 ' 入荷予定日（生）
-                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(SpdDefault.NOUKI_YMD).Dan _
-                                                  , .Fld(SpdDefault.NOUKI_YMD).Retu _
+                SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Fld(fldId.HMeiNoukiYmd).Dan _
+                                                  , .Fld(fldId.HMeiNoukiYmd).Retu _
                                                   , PI_MeiHLineNoInput.NOUKI_YMD, False)
 
                 '---------発注情報
                 ' 発注数量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.G_SUR).Dan _
-                                                      , .Fld(SpdDefault.G_SUR).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HtuSur).Dan _
+                                                      , .Fld(fldId.HtuSur).Retu _
                                                       , PI_MeiHLineNoInput.SUR, False)
 
                 ' 発注重量
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.G_JUR).Dan _
-                                                      , .Fld(SpdDefault.G_JUR).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HtuJur).Dan _
+                                                      , .Fld(fldId.HtuJur).Retu _
                                                       , PI_MeiHLineNoInput.JUR, False)
 
                 ' 発注金額
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.G_KIN).Dan _
-                                                      , .Fld(SpdDefault.G_KIN).Retu _
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.HtuKin).Dan _
+                                                      , .Fld(fldId.HtuKin).Retu _
                                                       , PI_MeiHLineNoInput.KIN, False)
 
                 ' 通貨コードがJPYの場合
                 If m_Target.TUKA_CD = "JPY" Then
                     ref_src_Tanka = PI_MeiHLineNoInput.TANKA
                     ' 単価
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.TANKA).Dan _
-                                                          , .Fld(SpdDefault.TANKA).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan _
+                                                          , .Fld(fldId.TANKA).Retu _
                                                           , ref_src_Tanka, False)
 
                     '最初の入力時は、発注金額を表示できるが、それ以降はできない。
@@ -389,24 +389,24 @@ Partial Public Class FRM_D31_001
                         AutoCalc_Kin(Gaka_Jur, PI_MeiHLineNoInput.G_TANKA_FL, Gaka_Sur, ref_src_Tanka, m_Sirsk.KNG_HSU_FL, ref_Kin)
                     End If
                     '金額
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.KIN).Dan _
-                                                          , .Fld(SpdDefault.KIN).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan _
+                                                          , .Fld(fldId.KIN).Retu _
                                                           , ref_Kin, False)
 
                     ' For yen the foreign unit price mirrors the yen unit price. Later amount
                     ' calculations read GAI_TANKA, so both prices must agree.
                     ref_src_Gai_Tanka = ref_src_Tanka
                     ' 外貨単価（表示する必要はないが、単価で金額計算するため）
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.GAI_TANKA).Dan _
-                                                          , .Fld(SpdDefault.GAI_TANKA).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan _
+                                                          , .Fld(fldId.GAI_TANKA).Retu _
                                                           , ref_src_Gai_Tanka, False)
 
                 Else
                     ' 通貨コードがJPY以外 （表示を見ながらの自動計算は実施できない）
                     ref_src_Gai_Tanka = PI_MeiHLineNoInput.GAI_TANKA
                     ' 外貨単価
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.GAI_TANKA).Dan _
-                                                          , .Fld(SpdDefault.GAI_TANKA).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_TANKA).Dan _
+                                                          , .Fld(fldId.GAI_TANKA).Retu _
                                                           , ref_src_Gai_Tanka, False)
 
                     '最初の入力時は、発注金額を表示できるが、それ以降はできない。
@@ -422,15 +422,15 @@ Partial Public Class FRM_D31_001
                     End If
 
                     ' 外貨金額
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.GAI_KIN).Dan _
-                                                          , .Fld(SpdDefault.GAI_KIN).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.GAI_KIN).Dan _
+                                                          , .Fld(fldId.GAI_KIN).Retu _
                                                           , ref_Gai_Kin, False)
 
                     '円でセットするため、表示を見ての計算を実施
                     ref_src_Tanka = Com07.COM07_RoundDecimal(ref_src_Gai_Tanka * txtRate.Value.Value, FK01.gKetaTANKA_SYOSU_DISP, m_Sirsk.KNG_HSU_FL, False)
                     ' 単価(円)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.TANKA).Dan _
-                                                          , .Fld(SpdDefault.TANKA).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.TANKA).Dan _
+                                                          , .Fld(fldId.TANKA).Retu _
                                                           , ref_src_Tanka, False)
 
                     ' The yen amount is the foreign amount times the rate, rounded to whole yen
@@ -440,8 +440,8 @@ Partial Public Class FRM_D31_001
                     ' cells already written stay filled.
                     ref_Kin = Com07.COM07_RoundDecimal(ref_Gai_Kin * txtRate.Value.Value, 0, m_Sirsk.KNG_HSU_FL, False)
                     ' 金額(円)
-                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(SpdDefault.KIN).Dan _
-                                                          , .Fld(SpdDefault.KIN).Retu _
+                    SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(fldId.KIN).Dan _
+                                                          , .Fld(fldId.KIN).Retu _
                                                           , ref_Kin, False)
 
                 End If
@@ -461,7 +461,7 @@ Partial Public Class FRM_D31_001
                 '行追加するときは最後の行の行削除を許可する。
                 If m_GamenKyoka.RowDel = True Then
                     ' 最後行の行削除を許可する。
-                    With m_SpdInfo.Fld(SpdDefault.GYO_NO)
+                    With m_SpdInfo.Fld(fldId.DelChk)
                         ' Before a new last row is appended, the current last entry's row-number
                         ' cell is unlocked, so this entry can be deleted once it is no longer
                         ' last.

@@ -36,59 +36,59 @@ Partial Public Class FRM_D31_001
         WW_TankaGengen = 0
 
         Try
-            With m_SpdInfo.Fld(C_colMain.DENKU)
+            With m_SpdInfo.Fld(fldId.HDATA_NO)
                 ' The clearing block below runs only when this cell's integer value is 0.
                 ' Otherwise only the signs, the amount, the colour and the cell states are
                 ' updated.
                 WW_Row = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu))
             End With
-            With m_SpdInfo.Fld(C_colMain.DENKU_CD)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 WW_DenkuKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             ' vI indexes m_DenkuSir for the sign factors used below, so it must be resolved before
             ' any value is rewritten.
             vI = FK07.FK07_GetDenkuIdx(m_DenkuSir, WW_DenkuKbn)
 
-            With m_SpdInfo.Fld(C_colMain.HIN_CD)
+            With m_SpdInfo.Fld(fldId.HIN_CD)
                 ' An empty item code takes the "初期表示" branches below, which reset only the two
                 ' choice codes.
                 WW_SirsyuKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            ' IRISU is read only when the case feature is enabled. Otherwise WW_Irisu keeps its
+            ' IRI_SUR is read only when the case feature is enabled. Otherwise WW_Irisu keeps its
             ' initial 0.
             If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
-                With m_SpdInfo.Fld(C_colMain.IRISU)
+                With m_SpdInfo.Fld(fldId.IRI_SUR)
                     WW_Irisu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
             End If
-            With m_SpdInfo.Fld(C_colMain.SURYO)
+            With m_SpdInfo.Fld(fldId.JUR)
                 WW_Su = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(C_colMain.CASE_QTY)
+            With m_SpdInfo.Fld(fldId.SUR)
                 WW_CaseQty = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(C_colMain.TANKA_NUKI)
+            With m_SpdInfo.Fld(fldId.TANKA)
                 WW_Tanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(C_colMain.TANKA)
+            With m_SpdInfo.Fld(fldId.GAI_TANKA)
                 WW_TankaGengen = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(C_colMain.LOT_FL)
+            With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                 WW_LotFl = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), genmLotFl)
             End With
-            With m_SpdInfo.Fld(C_colMain.LOT)
+            With m_SpdInfo.Fld(fldId.Hin_TANI_JUR)
                 WW_Lot = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
-            With m_SpdInfo.Fld(C_colMain.ZAIKO_YOUHI_IRUI)
+            With m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI)
                 WW_ZaikoYouhi = CType(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu), genmZaikoYouhi)
             End With
-            With m_SpdInfo.Fld(C_colMain.GENKA_DENKU_KIN_DETERMINE_KB)
+            With m_SpdInfo.Fld(fldId.G_TANKA_FL)
                 WW_Kin_Deter = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
                 WW_Irisu = Math.Abs(WW_Irisu) * m_DenkuSir(vI).SUR_FUGO
-                With m_SpdInfo.Fld(C_colMain.IRISU)
+                With m_SpdInfo.Fld(fldId.IRI_SUR)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Irisu)
                 End With
             End If
@@ -98,25 +98,25 @@ Partial Public Class FRM_D31_001
             ' a factor of -1, a typed 3 or -3 both become -3. Changing to a category with factor 1
             ' makes it 3.
             WW_Su = Math.Abs(WW_Su) * m_DenkuSir(vI).SUR_FUGO
-            With m_SpdInfo.Fld(C_colMain.SURYO)
+            With m_SpdInfo.Fld(fldId.JUR)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Su)
             End With
 
             WW_CaseQty = Math.Abs(WW_CaseQty) * m_DenkuSir(vI).SUR_FUGO
-            With m_SpdInfo.Fld(C_colMain.CASE_QTY)
+            With m_SpdInfo.Fld(fldId.SUR)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_CaseQty)
             End With
 
             ' Unit prices use TANKA_FUGO, which is separate from the quantity factor. The sign of
-            ' the computed amount therefore follows both factors. TANKA_NUKI and TANKA below get
+            ' the computed amount therefore follows both factors. TANKA and GAI_TANKA below get
             ' the same factor so the yen and foreign prices stay consistent.
             WW_Tanka = Math.Abs(WW_Tanka) * m_DenkuSir(vI).TANKA_FUGO
-            With m_SpdInfo.Fld(C_colMain.TANKA_NUKI)
+            With m_SpdInfo.Fld(fldId.TANKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Tanka)
             End With
 
             WW_TankaGengen = Math.Abs(WW_TankaGengen) * m_DenkuSir(vI).TANKA_FUGO
-            With m_SpdInfo.Fld(C_colMain.TANKA)
+            With m_SpdInfo.Fld(fldId.GAI_TANKA)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_TankaGengen)
             End With
 
@@ -129,10 +129,10 @@ Partial Public Class FRM_D31_001
                         Select Case WW_SirsyuKbn
                             Case ""
                                 ' 初期表示
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.HIN_NM1)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.SIRCND_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.KIKAKU)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
                         End Select
@@ -141,21 +141,21 @@ Partial Public Class FRM_D31_001
                         Select Case WW_SirsyuKbn
                             Case ""
                                 ' 初期表示
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.HIN_NM1)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.SIRCND_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.KIKAKU)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
                             Case Else
                                 'クリア
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_SYBT)
+                                With m_SpdInfo.Fld(fldId.LOT_NO)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_NM)
+                                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.KIGEN_DATE)
+                                With m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
                         End Select
@@ -164,21 +164,21 @@ Partial Public Class FRM_D31_001
                         Select Case WW_SirsyuKbn
                             Case ""
                                 ' 初期表示
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.HIN_NM1)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.SIRCND_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.KIKAKU)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
                             Case Else
                                 'クリア
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_SYBT)
+                                With m_SpdInfo.Fld(fldId.LOT_NO)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_NM)
+                                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.KIGEN_DATE)
+                                With m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
                         End Select
@@ -187,32 +187,32 @@ Partial Public Class FRM_D31_001
                         Select Case WW_SirsyuKbn
                             Case ""
                                 ' 初期表示
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.HIN_NM1)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.SIRCND_CHOICE_CD)
+                                With m_SpdInfo.Fld(fldId.KIKAKU)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
                             Case Else
                                 'クリア
                                 If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                                    With m_SpdInfo.Fld(C_colMain.SOUKO_CD)
+                                    With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                     End With
-                                    With m_SpdInfo.Fld(C_colMain.SOUKO_NM)
+                                    With m_SpdInfo.Fld(fldId.SOUKO_RM)
                                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                     End With
-                                    With m_SpdInfo.Fld(C_colMain.SURYO_TOTAL)
+                                    With m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD)
                                         SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                     End With
                                 End If
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_SYBT)
+                                With m_SpdInfo.Fld(fldId.LOT_NO)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_NM)
+                                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
-                                With m_SpdInfo.Fld(C_colMain.KIGEN_DATE)
+                                With m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                                 End With
                         End Select
@@ -222,136 +222,136 @@ Partial Public Class FRM_D31_001
                     ' because the amount calculation below reads the locals, not the cells.
                     Case Else
                         ' 上記以外はすべてクリア
-                        With m_SpdInfo.Fld(C_colMain.HIN_CD)
+                        With m_SpdInfo.Fld(fldId.HIN_CD)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_CD)
+                        With m_SpdInfo.Fld(fldId.HIN_NM1)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.SIRCND_CHOICE_CD)
+                        With m_SpdInfo.Fld(fldId.KIKAKU)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
                         If gunyUSE_SOUKO = genmKyokaKbn.Ari Then
-                            With m_SpdInfo.Fld(C_colMain.SOUKO_CD)
+                            With m_SpdInfo.Fld(fldId.SOUKO_CD)
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                             End With
-                            With m_SpdInfo.Fld(C_colMain.SOUKO_NM)
+                            With m_SpdInfo.Fld(fldId.SOUKO_RM)
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                             End With
-                            With m_SpdInfo.Fld(C_colMain.SURYO_TOTAL)
+                            With m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD)
                                 SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                             End With
                         End If
-                        With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_SYBT)
+                        With m_SpdInfo.Fld(fldId.LOT_NO)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.SIR_CHOICE_NM)
+                        With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.KIGEN_DATE)
+                        With m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                             SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
 
-                        ' Case quantity and IRISU are cleared only when the case feature is
+                        ' Case quantity and IRI_SUR are cleared only when the case feature is
                         ' enabled, matching the conditional read above.
                         If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
-                            With m_SpdInfo.Fld(C_colMain.CASE_SURYO)
+                            With m_SpdInfo.Fld(fldId.CASE_SUR)
                                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                             End With
                             WW_Irisu = 0
-                            With m_SpdInfo.Fld(C_colMain.IRISU)
+                            With m_SpdInfo.Fld(fldId.IRI_SUR)
                                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Irisu)
                             End With
                         End If
                         WW_Su = 0
-                        With m_SpdInfo.Fld(C_colMain.SURYO)
+                        With m_SpdInfo.Fld(fldId.JUR)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Su)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.TANI)
+                        With m_SpdInfo.Fld(fldId.JUR_TANI_NM)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
                         WW_CaseQty = 0
-                        With m_SpdInfo.Fld(C_colMain.CASE_QTY)
+                        With m_SpdInfo.Fld(fldId.SUR)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_CaseQty)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.CASE_TANI)
+                        With m_SpdInfo.Fld(fldId.TANI_NM)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
                         WW_Tanka = 0
-                        With m_SpdInfo.Fld(C_colMain.TANKA_NUKI)
+                        With m_SpdInfo.Fld(fldId.TANKA)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Tanka)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.GENKA_DENKU_KIN)
+                        With m_SpdInfo.Fld(fldId.KIN)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
                         WW_TankaGengen = 0
-                        With m_SpdInfo.Fld(C_colMain.TANKA)
+                        With m_SpdInfo.Fld(fldId.GAI_TANKA)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_TankaGengen)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.GAI_GENKA_DENKU_KIN)
+                        With m_SpdInfo.Fld(fldId.GAI_KIN)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.HIN_NM)
+                        With m_SpdInfo.Fld(fldId.HIN_NM1)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.KIKAKU)
+                        With m_SpdInfo.Fld(fldId.KIKAKU)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.HIN_SEQ)
+                        With m_SpdInfo.Fld(fldId.ZEIRIT)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.MAKER_NM)
+                        With m_SpdInfo.Fld(fldId.KAZEI_CD)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.MAKER_SEQ)
+                        With m_SpdInfo.Fld(fldId.Hin_SYOKEIHI_FL)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.BUNRUI_SEQ)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_BNR)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.HACYU_NO)
+                        With m_SpdInfo.Fld(fldId.HTU_NO)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.BUNRUI_NM)
+                        With m_SpdInfo.Fld(fldId.KAZEI_RM)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.HACYU_GYO_NO)
+                        With m_SpdInfo.Fld(fldId.HLINE_NO)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.HACYU_SURYO)
+                        With m_SpdInfo.Fld(fldId.HtuSur)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.HACYU_KIN)
+                        With m_SpdInfo.Fld(fldId.HtuKin)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.NYUKA_NO)
+                        With m_SpdInfo.Fld(fldId.HIN_SYU_CD)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.NYUKA_GYO_NO)
+                        With m_SpdInfo.Fld(fldId.HMEI_SEQ)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.KEIYAKU_NO)
+                        With m_SpdInfo.Fld(fldId.JYU_NO)
                             SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                         End With
-                        With m_SpdInfo.Fld(C_colMain.KEIYAKU_GYO_NO)
+                        With m_SpdInfo.Fld(fldId.JLINE_NO)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
 
                         ' Lot flag and stock requirement go back to their defaults in both the
                         ' cell and the local, so later steps on this line see the cleared state.
                         WW_LotFl = genmLotFl.Normal
-                        With m_SpdInfo.Fld(C_colMain.LOT_FL)
+                        With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, CInt(WW_LotFl))
                         End With
                         WW_Lot = 0
-                        With m_SpdInfo.Fld(C_colMain.LOT)
+                        With m_SpdInfo.Fld(fldId.Hin_TANI_JUR)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Lot)
                         End With
-                        With m_SpdInfo.Fld(C_colMain.LOT_KIN)
+                        With m_SpdInfo.Fld(fldId.Hin_HIRI_SUR)
                             SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, 0)
                         End With
                         WW_ZaikoYouhi = genmZaikoYouhi.NotNeed
-                        With m_SpdInfo.Fld(C_colMain.ZAIKO_YOUHI_IRUI)
+                        With m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI)
                             SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu, CInt(WW_ZaikoYouhi))
                         End With
                 End Select
@@ -359,14 +359,14 @@ Partial Public Class FRM_D31_001
 
             '金額計算
             With m_SpdInfo
-                ' Only JPY slips use TANKA_NUKI and write GENKA_DENKU_KIN. Every other currency
-                ' uses TANKA, rounds to GAI_KIN_KETA digits and writes GAI_GENKA_DENKU_KIN. The
+                ' Only JPY slips use TANKA and write KIN. Every other currency
+                ' uses GAI_TANKA, rounds to GAI_KIN_KETA digits and writes GAI_KIN. The
                 ' locals passed in already carry the category sign, or are zero after a full
                 ' clear.
                 If m_Target.TUKA_CD = "JPY" Then
                     AutoCalc_Kin(WW_Su, WW_Kin_Deter, WW_CaseQty,
                                  WW_Tanka, m_Sirsk.KNG_HSU_FL, WW_Kin)
-                    With .Fld(C_colMain.GENKA_DENKU_KIN)
+                    With .Fld(fldId.KIN)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_Kin)
                     End With
                     ' The follow-up handler is called with False. Totals are refreshed once at the
@@ -375,7 +375,7 @@ Partial Public Class FRM_D31_001
                 Else
                     AutoCalc_GaiKin(WW_Su, WW_Kin_Deter, WW_CaseQty,
                                         WW_TankaGengen, m_Sirsk.KNG_HSU_FL, m_Target.GAI_KIN_KETA, WW_GaiKin)
-                    With .Fld(C_colMain.GAI_GENKA_DENKU_KIN)
+                    With .Fld(fldId.GAI_KIN)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, WW_GaiKin)
                     End With
                     SpdInput_On_GaiKin(PI_FirstRow, False)
@@ -405,7 +405,7 @@ Partial Public Class FRM_D31_001
                     If WW_DenkuKbn = "190" OrElse WW_DenkuKbn = "191" Then
                         If m_GamenKyoka.RowDel Then
                             ' 直前行追加不可(行削除ボタン有りの場合)は、選択削除可能に変更
-                            With m_SpdInfo.Fld(C_colMain.DEL_SEL)
+                            With m_SpdInfo.Fld(fldId.DelChk)
                                 ' The cell is unlocked and also marked editable. Both calls are
                                 ' made here.
                                 Me.spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False

@@ -247,7 +247,7 @@ Partial Public Class FRM_D31_001
             If w_RecCnt < 0 Then Exit Sub
 
             '課税区分リストの設定
-            w_RecCnt = FK07.FK07_SetKazeiLst(FKDef.genmZeibun.Siire, m_KazeiSir, cboEditor_Kazei, w_MsgText, False)
+            w_RecCnt = FK07.FK07_SetKazeiLst(FKDef.genmZeibun.Sir, m_KazeiSir, cboEditor_Kazei, w_MsgText, False)
             If w_RecCnt < 0 Then Exit Sub
 
             '■基準日付の初期化

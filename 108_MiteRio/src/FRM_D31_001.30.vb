@@ -63,8 +63,8 @@ Partial Public Class FRM_D31_001
 
             Dim WK_KIHON_TANKA As Decimal
             WK_DENKU = SpdComm.GetCellValue_String( _
-               spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KBN).Dan, _
-               m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KBN).Retu)
+               spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.DENKU_CD).Dan, _
+               m_SpdInfo.Fld(fldId.DENKU_CD).Retu)
             ' This slip type index selects the quantity sign (SUR_FUGO) and price sign
             ' (TANKA_FUGO) used below. The slip type is read from the row itself, so it has to be
             ' entered before the product.
@@ -77,27 +77,27 @@ Partial Public Class FRM_D31_001
                 '(0010) 品名TEXTに関連デｰﾀを表示 20190219
                 '入数
                 WK_IRISU = SpdComm.GetCellValue_Decimal(spd1_Main, _
-                             PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.IRISU).Dan, _
-                             m_SpdInfo.Fld(FKDef.FK07_SIR_COL.IRISU).Retu)
+                             PI_FirstRow + m_SpdInfo.Fld(fldId.IRI_SUR).Dan, _
+                             m_SpdInfo.Fld(fldId.IRI_SUR).Retu)
                 '算数
                 WK_SANSUU = SpdComm.GetCellValue_Decimal(spd1_Main, _
-                            PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SANSUU).Dan, _
-                            m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SANSUU).Retu)
+                            PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, _
+                            m_SpdInfo.Fld(fldId.CASE_SUR).Retu)
             End If
 
             '数量
             WK_SUR = SpdComm.GetCellValue_Decimal(spd1_Main, _
-                        PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SUR).Dan, _
-                        m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SUR).Retu)
+                        PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, _
+                        m_SpdInfo.Fld(fldId.SUR).Retu)
             '重量
             WK_JUR = SpdComm.GetCellValue_Decimal(spd1_Main, _
-                        PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JUR).Dan, _
-                        m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JUR).Retu)
+                        PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, _
+                        m_SpdInfo.Fld(fldId.JUR).Retu)
 
             '完登区分
             Dim WK_KanryouKbn As Integer = SpdComm.GetCellValue_Integer(spd1_Main, _
-                                 PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KANRYOU_KBN).Dan, _
-                                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KANRYOU_KBN).Retu)
+                                 PI_FirstRow + m_SpdInfo.Fld(fldId.CHECK_MK).Dan, _
+                                 m_SpdInfo.Fld(fldId.CHECK_MK).Retu)
             ' When the target does no tax processing, the fixed code Q9 and index 0 are used
             ' instead of the product's tax code. Otherwise the rate index is looked up for the tax
             ' reference date, so the rate follows that date and not today.
@@ -110,11 +110,11 @@ Partial Public Class FRM_D31_001
             End If
 
             ' 品名１
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_NM).Dan, _
-                                             m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_NM).Retu, PI_HinStruct.HIN_NM)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, _
+                                             m_SpdInfo.Fld(fldId.HIN_NM1).Retu, PI_HinStruct.HIN_NM)
             ' 品名２
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_NM2).Dan, _
-                                             m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_NM2).Retu, PI_HinStruct.HIN_NM2)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIKAKU).Dan, _
+                                             m_SpdInfo.Fld(fldId.KIKAKU).Retu, PI_HinStruct.HIN_NM2)
 
             ' 倉庫・エンドユーザ（クリア）
             If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
@@ -122,26 +122,26 @@ Partial Public Class FRM_D31_001
                 ' for slip types 110 to 133 with ZAIKO_YOUHI = 1. For every other case they stay
                 ' empty.
                 With m_SpdInfo
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FK07_SIR_COL.SOUKO_CD).Dan, _
-                                                     .Fld(FKDef.FK07_SIR_COL.SOUKO_CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_CD).Dan, _
+                                                     .Fld(fldId.SOUKO_CD).Retu, "")
 
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FK07_SIR_COL.SOUKO_NM).Dan, _
-                                                     .Fld(FKDef.FK07_SIR_COL.SOUKO_NM).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.SOUKO_RM).Dan, _
+                                                     .Fld(fldId.SOUKO_RM).Retu, "")
 
-                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(FKDef.FK07_SIR_COL.ENDUSER_CD).Dan, _
-                                                     .Fld(FKDef.FK07_SIR_COL.ENDUSER_CD).Retu, "")
+                    SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(fldId.Sou_JIGYOU_CD).Dan, _
+                                                     .Fld(fldId.Sou_JIGYOU_CD).Retu, "")
                 End With
             End If
 
             ' 搬入店コード
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HANNYU_CD).Dan, _
-                                             m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HANNYU_CD).Retu, "")
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_NO).Dan, _
+                                             m_SpdInfo.Fld(fldId.LOT_NO).Retu, "")
             ' 搬入店名
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HANNYU_NM).Dan, _
-                                             m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HANNYU_NM).Retu, "")
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.LOT_RENBAN).Dan, _
+                                             m_SpdInfo.Fld(fldId.LOT_RENBAN).Retu, "")
             ' 仕入日
-            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SIRDT).Dan, _
-                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SIRDT).Retu, "")
+            SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SELL_BY_YMD).Dan, _
+                                           m_SpdInfo.Fld(fldId.SELL_BY_YMD).Retu, "")
 
             '********************************************************************
             '   品名マスタより
@@ -156,7 +156,7 @@ Partial Public Class FRM_D31_001
                 WK_IRISU = PI_HinStruct.HIRI_SUR
                 '入数
                 SpdComm.SetCellValue_Decimal(spd1_Main, _
-                    PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.IRISU).Dan, m_SpdInfo.Fld(FKDef.FK07_SIR_COL.IRISU).Retu, WK_IRISU)
+                    PI_FirstRow + m_SpdInfo.Fld(fldId.IRI_SUR).Dan, m_SpdInfo.Fld(fldId.IRI_SUR).Retu, WK_IRISU)
 
                 ' The unit count defaults only when it is still 0. It defaults to 1 carrying the
                 ' slip type's quantity sign, for example -1 when SUR_FUGO is -1.
@@ -168,7 +168,7 @@ Partial Public Class FRM_D31_001
                     WK_SANSUU = (Math.Abs(WK_SANSUU) * m_DenkuSir(WK_DenkuIdx).SUR_FUGO)
 
                     SpdComm.SetCellValue_Decimal(spd1_Main, _
-                        PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SANSUU).Dan, m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SANSUU).Retu, WK_SANSUU)
+                        PI_FirstRow + m_SpdInfo.Fld(fldId.CASE_SUR).Dan, m_SpdInfo.Fld(fldId.CASE_SUR).Retu, WK_SANSUU)
 
                 End If
             End If
@@ -177,11 +177,11 @@ Partial Public Class FRM_D31_001
 
             ' 数量
             SpdComm.SetCellValue_Decimal(spd1_Main, _
-                    PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SUR).Dan, m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SUR).Retu, WK_SUR)
+                    PI_FirstRow + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, WK_SUR)
 
             ' 数量単位名称
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JUR_TANI_NM).Dan, _
-                                    m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JUR_TANI_NM).Retu, Trim(PI_HinStruct.JUR_TANI_NM))
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR_TANI_NM).Dan, _
+                                    m_SpdInfo.Fld(fldId.JUR_TANI_NM).Retu, Trim(PI_HinStruct.JUR_TANI_NM))
             '----------------------------------------
             '   重量（計算欄：単位数）
             '----------------------------------------
@@ -202,28 +202,28 @@ Partial Public Class FRM_D31_001
             ' unit count. Otherwise the entered weight is kept and only re-signed by the slip
             ' type.
             SpdComm.SetCellValue_Decimal(spd1_Main, _
-                   PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JUR).Dan, m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JUR).Retu, WK_JUR)
+                   PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, WK_JUR)
             '----------------------------------------
             '   単位数－単位名称
             '----------------------------------------
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANI_NM).Dan, _
-                                        m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANI_NM).Retu, Trim(PI_HinStruct.TANI_NM))
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANI_NM).Dan, _
+                                        m_SpdInfo.Fld(fldId.TANI_NM).Retu, Trim(PI_HinStruct.TANI_NM))
 
             ' 原単価
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKATANKA).Dan, _
-                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKATANKA).Retu, 0)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, _
+                                           m_SpdInfo.Fld(fldId.TANKA).Retu, 0)
             ' 原価金額
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKAKINGAKU).Dan, _
-                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKAKINGAKU).Retu, 0)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, _
+                                           m_SpdInfo.Fld(fldId.KIN).Retu, 0)
             ' 単価
             WK_KIHON_TANKA = 0
             ' The price and amount start at 0. Only slip types 110, 120, 130, 111, 121 and 131
             ' look up a price below. All other types leave the row at 0.
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANKA).Dan, _
-                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANKA).Retu, WK_KIHON_TANKA)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, _
+                                           m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WK_KIHON_TANKA)
             '０クリア処理を追加
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.KINGAKU).Dan, _
-                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.KINGAKU).Retu, 0)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_KIN).Dan, _
+                                           m_SpdInfo.Fld(fldId.GAI_KIN).Retu, 0)
 
             '完登区分＝通常入力処理開始
             '******************************************************************
@@ -242,86 +242,86 @@ Partial Public Class FRM_D31_001
                PI_FirstRow > 0 Then
                 '１行前の仕入先等をワーク変数に入れ込む
                 WK_MaeRow = PI_FirstRow - m_SpdInfo.DanSuu
-                WK_MaeGyouSiireCd = SpdComm.GetCellValue_Integer(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SIRCD).Dan, _
-                                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SIRCD).Retu)
-                WK_MaeGyouKikaku = SpdComm.GetCellValue_String(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.KIKAKU).Dan, _
-                                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.KIKAKU).Retu)
-                WK_MaeGyouKanryouKbn = SpdComm.GetCellValue_Integer(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KANRYOU_KBN).Dan, _
-                                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KANRYOU_KBN).Retu)
-                WK_MaeGyouDenpNo = SpdComm.GetCellValue_Integer(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_NO).Dan, _
-                                                           m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_NO).Retu)
+                WK_MaeGyouSiireCd = SpdComm.GetCellValue_Integer(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(fldId.JLINE_NO).Dan, _
+                                                           m_SpdInfo.Fld(fldId.JLINE_NO).Retu)
+                WK_MaeGyouKikaku = SpdComm.GetCellValue_String(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(fldId.JYU_NO).Dan, _
+                                                           m_SpdInfo.Fld(fldId.JYU_NO).Retu)
+                WK_MaeGyouKanryouKbn = SpdComm.GetCellValue_Integer(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(fldId.CHECK_MK).Dan, _
+                                                           m_SpdInfo.Fld(fldId.CHECK_MK).Retu)
+                WK_MaeGyouDenpNo = SpdComm.GetCellValue_Integer(spd1_Main, WK_MaeRow + m_SpdInfo.Fld(fldId.JDATA_NO).Dan, _
+                                                           m_SpdInfo.Fld(fldId.JDATA_NO).Retu)
 
                 '仕入先をセットする
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SIRCD).Dan, _
-                                                      m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SIRCD).Retu, WK_MaeGyouSiireCd)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JLINE_NO).Dan, _
+                                                      m_SpdInfo.Fld(fldId.JLINE_NO).Retu, WK_MaeGyouSiireCd)
                 '規格をセット
-                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.KIKAKU).Dan, _
-                                                      m_SpdInfo.Fld(FKDef.FK07_SIR_COL.KIKAKU).Retu, WK_MaeGyouKikaku)
+                SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JYU_NO).Dan, _
+                                                      m_SpdInfo.Fld(fldId.JYU_NO).Retu, WK_MaeGyouKikaku)
                 '完登区分をセットする
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KANRYOU_KBN).Dan, _
-                                                      m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_KANRYOU_KBN).Retu, WK_MaeGyouKanryouKbn)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.CHECK_MK).Dan, _
+                                                      m_SpdInfo.Fld(fldId.CHECK_MK).Retu, WK_MaeGyouKanryouKbn)
                 '伝票番号をセットする
-                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_NO).Dan, _
-                                                      m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DENP_NO).Retu, WK_MaeGyouDenpNo)
+                SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JDATA_NO).Dan, _
+                                                      m_SpdInfo.Fld(fldId.JDATA_NO).Retu, WK_MaeGyouDenpNo)
             End If
             '****************************
             '***  消費税関連の追加  ***
             '****************************
             '消費税区分
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.cKAZEI_KBN).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.cKAZEI_KBN).Retu, WK_KAZEI_cd)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, _
+                 m_SpdInfo.Fld(fldId.KAZEI_CD).Retu, WK_KAZEI_cd)
             '消費税率RM
             WK_KazeiIdx = FK07_GetKazeiIdx(m_KazeiSir, WK_KAZEI_cd.Trim)
 
             ' The remark comes from the supplier tax array m_KazeiSir, using the same code written
             ' above, which is Q9 when tax is not processed. The tax class cell, however, gets the
             ' index from m_KazeiAll. The two indexes come from different arrays.
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_RM).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_RM).Retu, m_KazeiSir(WK_KazeiIdx).KAZEI_RM)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan, _
+                 m_SpdInfo.Fld(fldId.KAZEI_RM).Retu, m_KazeiSir(WK_KazeiIdx).KAZEI_RM)
             ' 消費税区分CD
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_Kbn).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_Kbn).Retu, WK_KouzeiIdx)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIRIT).Dan, _
+                 m_SpdInfo.Fld(fldId.ZEIRIT).Retu, WK_KouzeiIdx)
             ' 消費税相当額
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_GAKU).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_GAKU).Retu, 0)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEIOFF).Dan, _
+                 m_SpdInfo.Fld(fldId.ZEIOFF).Retu, 0)
             ' 消費税計
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_GOUKEI).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TAX_GOUKEI).Retu, 0)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.ZEI).Dan, _
+                 m_SpdInfo.Fld(fldId.ZEI).Retu, 0)
 
             '20品種コード
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_SYU_CD_SIR).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_SYU_CD_SIR).Retu, Trim(PI_HinStruct.HIN_SYU_CD_SIR))
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_SYU_CD).Dan, _
+                 m_SpdInfo.Fld(fldId.HIN_SYU_CD).Retu, Trim(PI_HinStruct.HIN_SYU_CD_SIR))
             ' This index reads the product class grouping from m_Hinsyu for the next cell.
             WK_HinsyuIdx = FK07_GetHinsyuIdx(m_Hinsyu, Trim(PI_HinStruct.HIN_SYU_CD_SIR))
 
             '21品種区分
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_SYU_kBN).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIN_SYU_kBN).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_BNR)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Dan, _
+                 m_SpdInfo.Fld(fldId.HIN_SYU_BNR).Retu, m_Hinsyu(WK_HinsyuIdx).HIN_SYU_BNR)
             '22事業所コード
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JIGYOU_CD).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_JIGYOU_CD).Dan, _
+                 m_SpdInfo.Fld(fldId.Hin_JIGYOU_CD).Retu, Trim(PI_HinStruct.JIGYOU_CD))
             '23消費型区分
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SYOKEIHI_FL).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SYOKEIHI_FL).Retu, PI_HinStruct.SYOKEIHI_FL)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_SYOKEIHI_FL).Dan, _
+                 m_SpdInfo.Fld(fldId.Hin_SYOKEIHI_FL).Retu, PI_HinStruct.SYOKEIHI_FL)
             '４・５
             '********************************************
             '商品マスタより（４・５）
             '********************************************
             'lotフラグ20170517
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.LotFl).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.LotFl).Retu, PI_HinStruct.LOT_FL)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_LOT_FL).Dan, _
+                 m_SpdInfo.Fld(fldId.Hin_LOT_FL).Retu, PI_HinStruct.LOT_FL)
             '単位重量(0)
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANI_JUR).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANI_JUR).Retu, PI_HinStruct.TANI_JUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Dan, _
+                 m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Retu, PI_HinStruct.TANI_JUR)
             '24日商数量
-            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIRI_SUR).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.HIRI_SUR).Retu, PI_HinStruct.HIRI_SUR)
+            SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_HIRI_SUR).Dan, _
+                 m_SpdInfo.Fld(fldId.Hin_HIRI_SUR).Retu, PI_HinStruct.HIRI_SUR)
             '25在庫用法
-            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.ZAIKO_YOUHI).Dan, _
-                 m_SpdInfo.Fld(FKDef.FK07_SIR_COL.ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
+            SpdComm.SetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Dan, _
+                 m_SpdInfo.Fld(fldId.Hin_ZAIKO_YOUHI).Retu, PI_HinStruct.ZAIKO_YOUHI)
             '元単価表示区分（画面）
-            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.G_TANKA_FL).Dan, _
-                m_SpdInfo.Fld(FKDef.FK07_SIR_COL.G_TANKA_FL).Retu, PI_HinStruct.G_TANKA_FL)
+            SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.G_TANKA_FL).Dan, _
+                m_SpdInfo.Fld(fldId.G_TANKA_FL).Retu, PI_HinStruct.G_TANKA_FL)
 
             '******************************************************
             '　在庫用法によるセル制御（在庫用法が零）
@@ -332,13 +332,13 @@ Partial Public Class FRM_D31_001
                 Case "110", "120", "130", "111", "121", "131"
                     '在庫用法による控え
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso PI_HinStruct.ZAIKO_YOUHI = 1 Then
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_CD).Dan, _
-                                                         m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_CD).Retu, Trim(PI_HinStruct.SOUKO_CD))
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_NM).Dan, _
-                                                         m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_NM).Retu, Trim(PI_HinStruct.M50_SOUKO_RM))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, _
+                                                         m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, Trim(PI_HinStruct.SOUKO_CD))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, _
+                                                         m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, Trim(PI_HinStruct.M50_SOUKO_RM))
 
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.ENDUSER_CD).Dan, _
-                                                         m_SpdInfo.Fld(FKDef.FK07_SIR_COL.ENDUSER_CD).Retu, Trim(PI_HinStruct.M50_JIGYOU_CD))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Dan, _
+                                                         m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Retu, Trim(PI_HinStruct.M50_JIGYOU_CD))
                     End If
                     '******************************************************
                     '　単価取得（得意先別）
@@ -358,13 +358,13 @@ Partial Public Class FRM_D31_001
                         WK_GATanka = WK_TanTanka
 
                         SpdComm.SetCellValue_Decimal( _
-                             spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKATANKA).Dan, _
-                             m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKATANKA).Retu, WK_GATanka)
+                             spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, _
+                             m_SpdInfo.Fld(fldId.TANKA).Retu, WK_GATanka)
 
                         WK_KIHON_TANKA = WK_TanTanka
                         SpdComm.SetCellValue_Decimal( _
-                            spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANKA).Dan, _
-                            m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANKA).Retu, WK_KIHON_TANKA)
+                            spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, _
+                            m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WK_KIHON_TANKA)
                     Else
                         Dim WK_GaTanTanka As Decimal
                         WK_GaTanTanka = 0
@@ -377,8 +377,8 @@ Partial Public Class FRM_D31_001
                         WK_KIHON_TANKA = WK_GaTanTanka
                         'spd
                         SpdComm.SetCellValue_Decimal( _
-                            spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANKA).Dan, _
-                            m_SpdInfo.Fld(FKDef.FK07_SIR_COL.TANKA).Retu, WK_KIHON_TANKA)
+                            spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, _
+                            m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WK_KIHON_TANKA)
                         ' A rate of 0 gives a cost price of 0 and no conversion is done.
                         If txtRate.Value = 0 Then
                             WK_GATanka = 0
@@ -391,20 +391,20 @@ Partial Public Class FRM_D31_001
                         End If
 
                         SpdComm.SetCellValue_Decimal( _
-                             spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKATANKA).Dan, _
-                             m_SpdInfo.Fld(FKDef.FK07_SIR_COL.GENKATANKA).Retu, WK_GATanka)
+                             spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.TANKA).Dan, _
+                             m_SpdInfo.Fld(fldId.TANKA).Retu, WK_GATanka)
                     End If
                     '在庫用法による控え
                 Case "112", "122", "132"
                     ' These slip types fill only the warehouse and end user. Their price stays 0.
                     If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari AndAlso PI_HinStruct.ZAIKO_YOUHI = 1 Then
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_CD).Dan, _
-                                                         m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_CD).Retu, Trim(PI_HinStruct.SOUKO_CD))
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_NM).Dan, _
-                                                         m_SpdInfo.Fld(FKDef.FK07_SIR_COL.SOUKO_NM).Retu, Trim(PI_HinStruct.M50_SOUKO_RM))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, _
+                                                         m_SpdInfo.Fld(fldId.SOUKO_CD).Retu, Trim(PI_HinStruct.SOUKO_CD))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_RM).Dan, _
+                                                         m_SpdInfo.Fld(fldId.SOUKO_RM).Retu, Trim(PI_HinStruct.M50_SOUKO_RM))
 
-                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(FKDef.FK07_SIR_COL.ENDUSER_CD).Dan, _
-                                                         m_SpdInfo.Fld(FKDef.FK07_SIR_COL.ENDUSER_CD).Retu, Trim(PI_HinStruct.M50_JIGYOU_CD))
+                        SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Dan, _
+                                                         m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).Retu, Trim(PI_HinStruct.M50_JIGYOU_CD))
                     End If
                 ' These slip types change nothing more. Codes not listed in any case behave the
                 ' same way.
@@ -427,7 +427,7 @@ Partial Public Class FRM_D31_001
                 If m_GamenKyoka.RowDel Then
                     '   データグリッドビューに明細行が存在する場合、一番上の明細行の
                     '   １列目の削除セルを入力可能にする
-                    With m_SpdInfo.Fld(FKDef.FK07_SIR_COL.DEL_BOTAN)
+                    With m_SpdInfo.Fld(fldId.DelChk)
                         ' The cell is unlocked as well as marked editable, so the delete button on
                         ' this row can be used.
                         spd1_Main.Cells(PI_FirstRow + .Dan, .Retu).Locked = False

@@ -220,50 +220,50 @@ Partial Public Class FRM_D31_001
 
                     '削除フラグ
                     Dim blnDeleRow = SpdComm.GetCellValue_Boolean(Me.spd1_Main _
-                                                                , intSpdRow + .Fld(FLD_SAKUJO).Dan _
-                                                                , .Fld(FLD_SAKUJO).Retu)
+                                                                , intSpdRow + .Fld(fldId.DelChk).Dan _
+                                                                , .Fld(fldId.DelChk).Retu)
 
                     '伝区入力
                     strDenkuCd = SpdComm.GetCellValue_String(Me.spd1_Main _
-                                                                , intSpdRow + .Fld(FLD_DENKU_CD).Dan _
-                                                                , .Fld(FLD_DENKU_CD).Retu)
+                                                                , intSpdRow + .Fld(fldId.DENKU_CD).Dan _
+                                                                , .Fld(fldId.DENKU_CD).Retu)
 
                     ' Deleted records add nothing, not even to LineCnt.
                     If Not blnDeleRow Then
                         '金額
                         decBdKin = SpdComm.GetCellValue_Decimal(Me.spd1_Main _
-                                                                , intSpdRow + .Fld(FLD_BD_KIN).Dan _
-                                                                , .Fld(FLD_BD_KIN).Retu)
+                                                                , intSpdRow + .Fld(fldId.KIN).Dan _
+                                                                , .Fld(fldId.KIN).Retu)
 
                         '課税区分（スプレッド読替）
                         intKazeiKbnSpd = SpdComm.GetCellValue_Integer(Me.spd1_Main _
-                                                        , intSpdRow + .Fld(FLD_KAZEI_KBN_SPD).Dan _
-                                                                    , .Fld(FLD_KAZEI_KBN_SPD).Retu)
+                                                        , intSpdRow + .Fld(fldId.ZEIRIT).Dan _
+                                                                    , .Fld(fldId.ZEIRIT).Retu)
 
                         '消費税
                         decBdZei = SpdComm.GetCellValue_Decimal(Me.spd1_Main _
-                                                        , intSpdRow + .Fld(FLD_BD_ZEI).Dan _
-                                                        , .Fld(FLD_BD_ZEI).Retu)
+                                                        , intSpdRow + .Fld(fldId.ZEI).Dan _
+                                                        , .Fld(fldId.ZEI).Retu)
 
                         '税込額
                         decBdZeiOff = SpdComm.GetCellValue_Decimal(Me.spd1_Main _
-                                                        , intSpdRow + .Fld(FLD_BD_ZEIOFF).Dan _
-                                                        , .Fld(FLD_BD_ZEIOFF).Retu)
+                                                        , intSpdRow + .Fld(fldId.ZEIOFF).Dan _
+                                                        , .Fld(fldId.ZEIOFF).Retu)
 
                         '外貨金額
                         decBdGaiKin = SpdComm.GetCellValue_Decimal(Me.spd1_Main _
-                                                        , intSpdRow + .Fld(FLD_BD_GAI_KIN).Dan _
-                                                        , .Fld(FLD_BD_GAI_KIN).Retu)
+                                                        , intSpdRow + .Fld(fldId.GAI_KIN).Dan _
+                                                        , .Fld(fldId.GAI_KIN).Retu)
 
                         '税率コード
                         strZeirituCd = SpdComm.GetCellValue_String(Me.spd1_Main _
-                                                        , intSpdRow + .Fld(FLD_TAX_RT_CD).Dan _
-                                                        , .Fld(FLD_TAX_RT_CD).Retu)
+                                                        , intSpdRow + .Fld(fldId.KAZEI_CD).Dan _
+                                                        , .Fld(fldId.KAZEI_CD).Retu)
 
                         '課税売上コード
                         strKazeiUriCd = SpdComm.GetCellValue_String(Me.spd1_Main _
-                                                        , intSpdRow + .Fld(FLD_KAZEI_URI_CD).Dan _
-                                                        , .Fld(FLD_KAZEI_URI_CD).Retu)
+                                                        , intSpdRow + .Fld(fldId.KAZEI_RM).Dan _
+                                                        , .Fld(fldId.KAZEI_RM).Retu)
 
                         m_BdTotal.LineCnt += 1
                         m_BdTotal.KIN += decBdKin
@@ -354,14 +354,14 @@ Partial Public Class FRM_D31_001
                 Dim bReturn As Boolean = True
 
                 '金額が許容範囲内なら正常終了
-                If (CONST_KINGAKU_MIN <= .KIN AndAlso .KIN <= CONST_KINGAKU_MAX) Then bReturn = False
+                If (-FKDef.GC_KIN_MAX <= .KIN AndAlso .KIN <= FKDef.GC_KIN_MAX) Then bReturn = False
 
                 If bReturn = True Then
                     '金額が許容範囲外なら-100を返し、メッセージ表示させる
                     PW_Return = -100
                 Else
                     '正常終了
-                    PW_Return = RTN_NORMAL
+                    PW_Return = FK01.RTN_OK
                 End If
 
             End With

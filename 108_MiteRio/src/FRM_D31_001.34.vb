@@ -441,7 +441,7 @@ Partial Public Class FRM_D31_001
                             '支払済み仕入先締処理確認区分がありの場合、警告とする
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                                If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                     sMsg1 &= txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                              "（[はい]を押下した場合は、再度" & txtSimeYmd.DisplayText & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 Else
@@ -450,7 +450,7 @@ Partial Public Class FRM_D31_001
                                 End If
 
                             Else
-                                If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                     sMsg = txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                            "登録できません。"
                                 Else
@@ -465,7 +465,7 @@ Partial Public Class FRM_D31_001
                             '支払済み仕入先締処理確認区分がありの場合、警告とする
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                                If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                     sMsg1 &= txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                              "（[はい]を押下した場合は、再度" & txtSimeYmd.DisplayText & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                                 Else
@@ -474,7 +474,7 @@ Partial Public Class FRM_D31_001
                                 End If
 
                             Else
-                                If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                     sMsg = txtSimeYmd.DisplayText & "の支払締切済みですので登録できません。"
                                 Else
                                     sMsg = txtSimeYmd.DisplayText & "の支払締切済みですので登録できません。" & vbCrLf & _
@@ -492,7 +492,7 @@ Partial Public Class FRM_D31_001
                         '支払済み仕入先締処理確認区分がありの場合、警告とする
                         If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                            If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                            If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                 sMsg1 &= txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                          "（[はい]を押下した場合は、再度" & txtSimeYmd.DisplayText & "の支払締切処理を行って下さい。）" & vbCrLf & vbCrLf
                             Else
@@ -658,7 +658,7 @@ Partial Public Class FRM_D31_001
                             '支払済み仕入先締処理確認区分がありの場合、警告とする
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                                If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                     sMsg1 &= strOldSimeBi3 & "の支払締切済みです。" & vbCrLf & _
                                              "（[はい]を押下した場合は、再度" & strOldSimeBi3 & "の支払締切処理を行って下さい。）" & vbCrLf
                                 Else
@@ -671,7 +671,7 @@ Partial Public Class FRM_D31_001
                             '支払済み仕入先締処理確認区分がありの場合、警告とする
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                                If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                     sMsg1 &= strOldSimeBi3 & "の支払締切済みです。" & vbCrLf & _
                                              "（[はい]を押下した場合は、再度" & strOldSimeBi3 & "の支払締切処理を行って下さい。）" & vbCrLf
                                 Else
@@ -687,7 +687,7 @@ Partial Public Class FRM_D31_001
                         '支払済み仕入先締処理確認区分がありの場合、警告とする
                         If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                            If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                            If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                 sMsg1 &= strOldSimeBi3 & "の支払締切済みです。" & vbCrLf & _
                                          "（[はい]を押下した場合は、再度" & strOldSimeBi3 & "の支払締切処理を行って下さい。）" & vbCrLf
                             Else
@@ -711,7 +711,7 @@ Partial Public Class FRM_D31_001
                                 '支払済み仕入先締処理確認区分がありの場合、警告とする
                                 If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                                    If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                    If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                         sMsg1 &= txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                                  "（[はい]を押下した場合は、再度" & txtSimeYmd.DisplayText & "の支払締切処理を行って下さい。）" & vbCrLf
                                     Else
@@ -720,7 +720,7 @@ Partial Public Class FRM_D31_001
                                     End If
 
                                 Else
-                                    If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                    If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                         sMsg = txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                                "修正できません。"
                                     Else
@@ -735,7 +735,7 @@ Partial Public Class FRM_D31_001
                                 '支払済み仕入先締処理確認区分がありの場合、警告とする
                                 If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                                    If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                    If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                         sMsg1 &= txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                                  "（[はい]を押下した場合は、再度" & txtSimeYmd.DisplayText & "の支払締切処理を行って下さい。）" & vbCrLf
                                     Else
@@ -744,7 +744,7 @@ Partial Public Class FRM_D31_001
                                     End If
 
                                 Else
-                                    If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                    If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                         sMsg = txtSimeYmd.DisplayText & "の支払締切済みですので修正できません。"
                                     Else
                                         sMsg = txtSimeYmd.DisplayText & "の支払締切済みですので修正できません。" & vbCrLf & _
@@ -759,7 +759,7 @@ Partial Public Class FRM_D31_001
                             '支払済み仕入先締処理確認区分がありの場合、警告とする
                             If gunySIHAKYOKA_KBN = genmKyokaKbn.Ari Then
 
-                                If m_Sihsk.CHU_PRN_FL = genmShiprnFl.Mi Then
+                                If m_Sihsk.CHU_PRN_FL = genmChuPrnFL.Nasi Then
                                     sMsg1 &= txtSimeYmd.DisplayText & "の支払締切済みです。" & vbCrLf & _
                                              "（[はい]を押下した場合は、再度" & txtSimeYmd.DisplayText & "の支払締切処理を行って下さい。）" & vbCrLf
                                 Else

@@ -53,11 +53,11 @@ Partial Public Class FRM_D31_001
                 For i = 0 To (iRowCnt - .DanSuu + 1) Step .DanSuu
 
                     '明細SEQ が空行となる場合を排除
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.SEQ)
+                    With .Fld(fldId.MEI_SEQ)
                         DataSEQ = SpdComm.GetCellValue_Integer(spd1_Main, i + .Dan, .Retu)
                     End With
 
-                    ' A zero SEQ aborts the whole read rather than skipping the row.
+                    ' A zero MEI_SEQ aborts the whole read rather than skipping the row.
                     If DataSEQ = 0 Then
                         PO_ErrMsg = "明細内容の読み込み処理でエラーが発生しました。" & vbCrLf & _
                                     "明細SEQ＝0のデータが検出されました。"
@@ -67,7 +67,7 @@ Partial Public Class FRM_D31_001
 
                     '読込時のリストと同じ明細SEQ で照合
                     ListIdx = -1
-                    ' The first match wins. If the grid repeats a SEQ, the same loaded record is
+                    ' The first match wins. If the grid repeats a MEI_SEQ, the same loaded record is
                     ' added twice.
                     For j As Integer = 0 To m_SirOld.Bd.Count - 1 Step 1
                         If m_SirOld.Bd(j).MEI_SEQ = DataSEQ Then
@@ -91,16 +91,16 @@ Partial Public Class FRM_D31_001
                     '******************************************
                     '*必要な項目だけを更新リストに設定
                     '1 ##########品名
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.HIN_NM1)
+                    With .Fld(fldId.HIN_NM1)
                         JRec.HIN_NM1 = SpdComm.GetCellValue_String(spd1_Main, i + .Dan, .Retu)
                     End With
 
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.KIKAKU)
+                    With .Fld(fldId.KIKAKU)
                         JRec.KIKAKU = SpdComm.GetCellValue_String(spd1_Main, i + .Dan, .Retu)
                     End With
 
 
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.IKKATU_KIN)
+                    With .Fld(fldId.ZEI)
                         ' Only one batch-tax field is overwritten per row: MIHA_IKKATUZEI for slip
                         ' type 997, KAIK_IKKATUZEI otherwise. The other keeps its loaded value.
                         Select Case JRec.DENKU_CD
@@ -111,24 +111,24 @@ Partial Public Class FRM_D31_001
                         End Select
                     End With
 
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.ZEIRIT)
+                    With .Fld(fldId.ZEIRIT)
                         JRec.ZEIRIT = SpdComm.GetCellValue_Integer(spd1_Main, i + .Dan, .Retu)
                     End With
 
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.KAZEI_KBN)
+                    With .Fld(fldId.KAZEI_CD)
                         JRec.KAZEI_CD = SpdComm.GetCellValue_String(spd1_Main, i + .Dan, .Retu)
                     End With
 
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.BIKOU)
+                    With .Fld(fldId.BIKOU)
                         JRec.BIKOU = SpdComm.GetCellValue_String(spd1_Main, i + .Dan, .Retu)
                     End With
 
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.BIKOU2)
+                    With .Fld(fldId.BIKOU2)
                         JRec.BIKOU2 = SpdComm.GetCellValue_String(spd1_Main, i + .Dan, .Retu)
                     End With
 
                     '2 ##########チェック
-                    With .Fld(CLS_D31_Sir.enmD31SpdField.CHECK_MK)
+                    With .Fld(fldId.CHECK_MK)
                         If SpdComm.GetCellValue_Boolean(spd1_Main, i + .Dan, .Retu) Then
                             JRec.CHECK_MK = 1
                         Else

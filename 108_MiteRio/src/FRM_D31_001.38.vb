@@ -189,20 +189,20 @@ Partial Public Class FRM_D31_001
                     Dim wDenkunIdx As Integer = FK07.FK07_GetDenkuIdx(m_DenkuSir, .DENKU_CD)
 
                     '更新項目チェック
-                    Dim wEnableJur    As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.JUR).Dan,    m_SpdInfo.Fld(SIRLINE_SPDCOL.JUR).Retu)
+                    Dim wEnableJur    As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(fldId.JUR).Dan,    m_SpdInfo.Fld(fldId.JUR).Retu)
                     ' Edit states are read from the sheet before any check, so the sign checks
                     ' below skip cells the user cannot change.
-                    Dim wEnableSur    As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.SUR).Dan,    m_SpdInfo.Fld(SIRLINE_SPDCOL.SUR).Retu)
-                    Dim wEnableTanka  As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.TANKA).Dan,  m_SpdInfo.Fld(SIRLINE_SPDCOL.TANKA).Retu)
-                    Dim wEnableKin    As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.KIN).Dan,    m_SpdInfo.Fld(SIRLINE_SPDCOL.KIN).Retu)
+                    Dim wEnableSur    As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(fldId.SUR).Dan,    m_SpdInfo.Fld(fldId.SUR).Retu)
+                    Dim wEnableTanka  As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(fldId.TANKA).Dan,  m_SpdInfo.Fld(fldId.TANKA).Retu)
+                    Dim wEnableKin    As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(fldId.KIN).Dan,    m_SpdInfo.Fld(fldId.KIN).Retu)
 
                     '現場掛け区分チェック
-                    If m_DenkuSir(wDenkunIdx).GENKAKE_FL <> genmGenKakeFl.Nashi AndAlso _
+                    If m_DenkuSir(wDenkunIdx).GENKAKE_FL <> genmGenKakeFl.None AndAlso _
                         m_DenkuSir(wDenkunIdx).GENKAKE_FL <> m_Target.GENKAKE_FL Then
-                        ' A DENKU_CD whose GENKAKE_FL is not Nashi must match the slip's
+                        ' A DENKU_CD whose GENKAKE_FL is not None must match the slip's
                         ' GENKAKE_FL.
-                        PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.DENKU_CD).Dan
-                        PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.DENKU_CD).Retu
+                        PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                        PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                         PO_ErrMsg = "この伝票の現掛区分では、伝区に「" & m_DenkuSir(wDenkunIdx).DENKU_RM & "」を指定することはできません。"
                         Exit Try
                     End If
@@ -213,8 +213,8 @@ Partial Public Class FRM_D31_001
                             ' A product code is required for these thirteen codes, including 113,
                             ' 123, 133 and 114, which skip the warehouse check below.
                             If Trim(.HIN_CD) = "" Then
-                                PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                                PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "商品コードを入力して下さい。"
                                 Exit Try
                             End If
@@ -226,16 +226,16 @@ Partial Public Class FRM_D31_001
                         If m_SirNew.Bd(wHid).DENKU_CD.Trim = "114" Then
                             '伝区が諸経費の場合、仕入経費用商品のみ入力可
                             If .Hin_SYOKEIHI_FL <> 1 Then
-                                PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                                PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "諸経費伝区の場合、商品コードには仕入経費用商品を入力して下さい。"
                                 Exit Try
                             End If
                         Else
                             '伝票区分が諸経費以外の場合、仕入経費用商品は入力不可
                             If .Hin_SYOKEIHI_FL = 1 Then
-                                PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                                PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                                PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                 PO_ErrMsg = "この商品コードは仕入経費用商品のため、諸経費伝区以外では入力できません。"
                                 Exit Try
                             End If
@@ -250,8 +250,8 @@ Partial Public Class FRM_D31_001
                             Select Case Trim(.DENKU_CD)
                                 Case "110", "120", "130", "111", "121", "131", "112", "122", "132"
                                     '在庫管理要で倉庫が未入力の場合はエラー　Ver1.25.1
-                                    PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.SOUKO_CD).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.SOUKO_CD).Retu
+                                    PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.SOUKO_CD).Retu
                                     PO_ErrMsg = "この明細の商品は在庫管理要否＝要のため、倉庫を入力して下さい。"
                                     Exit Try
                             End Select
@@ -265,8 +265,8 @@ Partial Public Class FRM_D31_001
                             ' the slip date.
                             If .Hin_LOT_FL = genmLotFl.Lot Then
                                 If .LOT_NO.Trim = "" Then
-                                    PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.LOT_NO).Dan
-                                    PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.LOT_NO).Retu
+                                    PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.LOT_NO).Dan
+                                    PO_ErrCol = m_SpdInfo.Fld(fldId.LOT_NO).Retu
                                     PO_ErrMsg = "LOTNoを入力して下さい。"
                                     Exit Try
                                 Else
@@ -277,8 +277,8 @@ Partial Public Class FRM_D31_001
                                         ' This is also a text comparison of dates, and the user
                                         ' may confirm and continue.
                                         If txtDenYmd.Text < m_SirNew.Bd(wHid).LOT_IN_YMD Then
-                                            PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.LOT_NO).Dan
-                                            PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.LOT_NO).Retu
+                                            PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.LOT_NO).Dan
+                                            PO_ErrCol = m_SpdInfo.Fld(fldId.LOT_NO).Retu
                                             ' The form is enabled only while the offending cell is
                                             ' focused and the question is open, then it is
                                             ' disabled again. Focus cannot move to a control on a
@@ -331,8 +331,8 @@ Partial Public Class FRM_D31_001
                         ' get this same prompt. For an unknown code wSebSekou stays empty, so the
                         ' date check below never fails.
                         If bExist = False Then
-                            PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                            PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                             Me.Enabled = True
                             HideEditor(False)
                             spd1.Focus()
@@ -353,8 +353,8 @@ Partial Public Class FRM_D31_001
 
                         '施工日より前の仕入あり日の場合はエラー
                         If txtDenYmd.Text < wSebSekou Then
-                            PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.KAZEI_CD).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.KAZEI_CD).Retu
+                            PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "指定した税区分の施工日(" & Com06_DayFmt(wSebSekou) & ")より仕入日が古い日付になっているため、登録できません。"
                             Exit Try
                         End If
@@ -363,8 +363,8 @@ Partial Public Class FRM_D31_001
                         If m_Target.TAX_PROC_FL = genmTaxProcFl.Nasi AndAlso _
                            m_SirNew.Bd(wHid).ZEIRIT <> 0 Then
                             ' With TAX_PROC_FL Nasi, any line with a nonzero ZEIRIT is refused.
-                            PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.KAZEI_CD).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.KAZEI_CD).Retu
+                            PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.KAZEI_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.KAZEI_RM).Retu
                             PO_ErrMsg = "税処理区分が「税計算なし」の場合は課税対象の税区分を登録できません。"
                             Exit Try
                         End If
@@ -375,7 +375,7 @@ Partial Public Class FRM_D31_001
                         Trim(.SOUKO_CD) <> "" Then
                         ' Stock is checked only with warehouses in use, a warehouse on the line,
                         ' the stock check option not None, and one of six codes.
-                        If gunyCHECK_ZAIKO <> genmCheck3Type.None Then
+                        If gunyCHECK_ZAIKO <> genmCheck3Type.Nasi Then
                             '一般 または ロットで入出庫した数量がマイナス
                             Select Case Trim(.DENKU_CD)
                                 Case "110", "120", "130", "111", "121", "131"
@@ -396,16 +396,16 @@ Partial Public Class FRM_D31_001
                                         Exit Select
                                     ElseIf wRet = 100 OrElse wRet = 200 Then
                                     Else
-                                        PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                                        PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                         Exit Try
                                     End If
 
                                     ' In warning mode the user may carry on. Otherwise the message
                                     ' from the stock check becomes the error.
                                     If gunyCHECK_ZAIKO = genmCheck3Type.Warning Then
-                                        PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                                        PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                         Me.Enabled = True
                                         HideEditor(False)
                                         spd1.Focus()
@@ -422,8 +422,8 @@ Partial Public Class FRM_D31_001
                                             Exit Try
                                         End If
                                     Else
-                                        PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                                        PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                                        PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                                        PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                                         Exit Try
                                     End If
                             End Select
@@ -548,8 +548,8 @@ Partial Public Class FRM_D31_001
                         ' All three sign checks feed one flag, so a line gets at most one prompt,
                         ' which shows the expected signs and the LINE_NO.
                         If wChkFlg Then
-                            PO_ErrRow = wDan + m_SpdInfo.Fld(SIRLINE_SPDCOL.DENKU_CD).Dan
-                            PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.DENKU_CD).Retu
+                            PO_ErrRow = wDan + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                            PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                             Me.Enabled = True
                             HideEditor(False)
                             spd1.Focus()
@@ -579,13 +579,13 @@ Partial Public Class FRM_D31_001
                 ' The line-count limits run only after every line has passed, so line warnings may
                 ' already have been answered. Zero lines point at the first line's product cell,
                 ' and over 200 points at the last line's DENKU_CD cell.
-                PO_ErrRow = 0 + m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Dan
-                PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.HIN_CD).Retu
+                PO_ErrRow = 0 + m_SpdInfo.Fld(fldId.HIN_CD).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.HIN_CD).Retu
                 PO_ErrMsg = "明細を1行以上入力して下さい。"
                 Exit Try
             ElseIf m_BdTotal.LineCnt > 200 Then
-                PO_ErrRow = (m_SirNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(SIRLINE_SPDCOL.DENKU_CD).Dan
-                PO_ErrCol = m_SpdInfo.Fld(SIRLINE_SPDCOL.DENKU_CD).Retu
+                PO_ErrRow = (m_SirNew.Bd.Count - 1) * m_SpdInfo.DanSuu + m_SpdInfo.Fld(fldId.DENKU_RM).Dan
+                PO_ErrCol = m_SpdInfo.Fld(fldId.DENKU_RM).Retu
                 PO_ErrMsg = "明細が" & 200 & "行を超えています。"
                 Exit Try
             End If

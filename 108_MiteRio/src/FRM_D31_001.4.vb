@@ -192,8 +192,8 @@ Partial Public Class FRM_D31_001
                             ' and 8, five lines.
                             Dim iLastTop As Integer = iMaxRow - m_SpdInfo.DanSuu + 1
                             For ypos As Integer = 0 To iLastTop Step m_SpdInfo.DanSuu
-                                Dim strSYOZEI_KBN As String = SpdComm.GetCellValue_String(spd1_Main, ypos + m_SpdInfo.Fld(FKCommon.spdFk1_Afld.SYOZEI_KBN).Dan, m_SpdInfo.Fld(FKCommon.spdFk1_Afld.SYOZEI_KBN).Retu)
-                                Dim dblSYOHIZEI_KIN As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, ypos + m_SpdInfo.Fld(FKCommon.spdFk1_Afld.SYOHIZEI_KIN).Dan, m_SpdInfo.Fld(FKCommon.spdFk1_Afld.SYOHIZEI_KIN).Retu)
+                                Dim strSYOZEI_KBN As String = SpdComm.GetCellValue_String(spd1_Main, ypos + m_SpdInfo.Fld(fldId.KAZEI_CD).Dan, m_SpdInfo.Fld(fldId.KAZEI_CD).Retu)
+                                Dim dblSYOHIZEI_KIN As Decimal = SpdComm.GetCellValue_Decimal(spd1_Main, ypos + m_SpdInfo.Fld(fldId.ZEI).Dan, m_SpdInfo.Fld(fldId.ZEI).Retu)
 
                                 ' Tax on rows whose tax class is "997" goes to the unpaid balance.
                                 ' Tax on every other row goes to the credit purchase balance.

@@ -94,10 +94,10 @@ Partial Public Class FRM_D31_001
               e.Handled = True
               ' Both rights are always evaluated here. Browsing is offered only when the user has
               ' both use and inquiry rights for the order list.
-              Ret = FK03HtuMei.ShowSansyo(Me, m_Sirsk.CD, True, FK03HtuMei.genmFK03HtuMei_NyuukaFlBit.teigen14, cboTuka.SelectedItem.Text, sirHAD, FK01_Kengen_CanUse(m_nKyokaKbn_HtuDsp) And FK01_Kengen_CanSyokai(m_nKyokaKbn_HtuDsp))
+              Ret = FK03HtuMei.ShowSansyo(Me, m_Sirsk.CD, True, FK03HtuMei.genmFK03HtuMei_NyuukaFlBit.Mi, cboTuka.SelectedItem.Text, sirHAD, FK01_Kengen_CanUse(m_nKyokaKbn_HtuDsp) And FK01_Kengen_CanSyokai(m_nKyokaKbn_HtuDsp))
               Call FK01_FncToTopGamen(Me.Handle, "")
 
-              If Ret = CLS_FK_Lib.CommConst.C_OK Then
+              If Ret = FK01.RTN_OK Then
 
                 '発注行Noの妥当性チェック（同一行で入力済でないか判定）
                 Ret = SearchHMeiSeq_In_SpdRows(sirHAD.HDATA_NO, sirHAD.HMEI_SEQ, WhereRow)
@@ -108,7 +108,7 @@ Partial Public Class FRM_D31_001
                   '発注行が、自動補填可であることを確認する
                   '受注データがまだ存在せず、且つ、未入荷の入荷済区分（仮特定が行われた）場合は、自動補填が可能と判断する
                   Ret = Read_D22_HTU_BD_Minyuuka(sirHAD.HDATA_NO, sirHAD.HMEI_SEQ, m_MeisaiInput_HLineNo, strErrMsg)
-                  If Ret = CLS_FK_Lib.CommConst.C_OK Then
+                  If Ret = FK01.RTN_OK Then
 
                     '発注行Noをスプレッドにセット
                     txtEditorStr_Cd.Text = m_MeisaiInput_HLineNo.Hd_HTU_NO
@@ -163,9 +163,9 @@ Partial Public Class FRM_D31_001
             Case 26  '元受注
               '受注一覧起動
               e.Handled = True
-              Ret = FK03JyuMei.ShowSansyo(Me, , , , , , sirJAD, FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp))
+              Ret = FK03JyuMei.ShowSansyo(Me, "", False, FK03JyuMei.genmFK03JyuMei_SyukkaFlBit.All, FK03JyuMei.genmFK03JyuMei_KanseiOnlyBit.CheckOff, "", sirJAD, FK01_Kengen_CanUse(m_nKyokaKbn_JyuDsp) And FK01_Kengen_CanSyokai(m_nKyokaKbn_JyuDsp))
               Call FK01_FncToTopGamen(Me.Handle, "")
-              If Ret = CLS_FK_Lib.CommConst.C_OK Then
+              If Ret = FK01.RTN_OK Then
                 m_MeisaiInput_JLineNo = sirJAD
 
                 txtEditorStr_Cd.Text = sirJAD.JYU_NO
@@ -202,12 +202,12 @@ Partial Public Class FRM_D31_001
                   gusrFK02_HinCdTop = HinCd_Bf
                   If sJyoutai = "114" Then        '預品対応（品名ヘルプ検索に品物区分による条件追加）
                     '品名検索
-                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , HinbutuKBN.Yotaku, SpdComm.HinDispRank.GenkaShn)
+                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , FK02.FK02Hin_SyokeihiParam.Syokeihi, SpdComm.HinDispRank.GenkaShn)
                   Else
                     '品名検索
-                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , HinbutuKBN.Kaitori, SpdComm.HinDispRank.GenkaShn)
+                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , FK02.FK02Hin_SyokeihiParam.Normal, SpdComm.HinDispRank.GenkaShn)
                   End If
-                  If nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                  If nRtn = FK01.RTN_OK Then
 
                     m_MeisaiInput_Hin = gusrFK02_Hin
                     txtEditorStr_Cd.Text = gusrFK02_Hin.HIN_CD
@@ -225,12 +225,12 @@ Partial Public Class FRM_D31_001
                   gusrFK02_HinCdTop = HinCd_Bf
                   If sJyoutai = "114" Then       '預品対応（品名ヘルプ検索に品物区分による条件追加）
                     '品名検索
-                    nRtn = FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , HinbutuKBN.Yotaku, SpdComm.HinDispRank.GenkaShn)
+                    nRtn = FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , FK02.FK02Hin_SyokeihiParam.Syokeihi, SpdComm.HinDispRank.GenkaShn)
                   Else
                     '品名検索
-                    nRtn = FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , HinbutuKBN.Kaitori, SpdComm.HinDispRank.GenkaShn)
+                    nRtn = FK02_SearchMulti_Hin(FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , FK02.FK02Hin_SyokeihiParam.Normal, SpdComm.HinDispRank.GenkaShn)
                   End If
-                  If nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                  If nRtn = FK01.RTN_OK Then
 
                     ' Layout stays suspended during the loop. The Finally block resumes it even if
                     ' an exception is thrown partway through.
@@ -281,7 +281,7 @@ Partial Public Class FRM_D31_001
                   e.Handled = True
                   '倉庫抽出
                   nRtn = FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD)
-                  If nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                  If nRtn = FK01.RTN_OK Then
                     With m_MeisaiInput_Souko
                       .Initialize()
                       .SOUKO_CD = gusrFK02_Souko.SOUKO_CD.Trim
@@ -309,7 +309,7 @@ Partial Public Class FRM_D31_001
                   '在庫ヘルプ表示(バックグラウンドでの再検索を避けるため、選択時にスプレッドへのセットは呼び出し元で行う)
                   nRtn = ShowZaikoBox(WhereRow, bSearch, strSSOUKO)
 
-                  If bSearch AndAlso nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                  If bSearch AndAlso nRtn = FK01.RTN_OK Then
 
                     m_MeisaiInput_Souko = strSSOUKO
                     txtEditorStr_Cd.Text = m_MeisaiInput_Souko.SOUKO_CD
@@ -327,7 +327,7 @@ Partial Public Class FRM_D31_001
 
                     '倉庫抽出
                     nRtn = FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD)
-                    If nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                    If nRtn = FK01.RTN_OK Then
                       With m_MeisaiInput_Souko
                         .Initialize()
                         .SOUKO_CD = gusrFK02_Souko.SOUKO_CD.Trim
@@ -377,7 +377,7 @@ Partial Public Class FRM_D31_001
                     nRtn = ShowLotZaikoBox(WhereRow, False, strSLOT)
                   End If
 
-                  If bSearch AndAlso nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                  If bSearch AndAlso nRtn = FK01.RTN_OK Then
                     txtEditorStr_Cd.Text = strSLOT.LOT_NO
                     txtEditorStr_Cd.Modified = True
                     ' Lot number, sequence, sell-by date, unit cost, spec, unit name and receipt
@@ -453,12 +453,12 @@ Partial Public Class FRM_D31_001
 
                     '品名検索(エディタにて変更加えた場合のみヘルプ表示)
                     If sJyoutai = "114" Then
-                      nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", , , , , , , HinbutuKBN.Yotaku, SpdComm.HinDispRank.GenkaShn)
+                      nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", , , , , , , FK02.FK02Hin_SyokeihiParam.Syokeihi, SpdComm.HinDispRank.GenkaShn)
                     Else
-                      nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", , , , , , , HinbutuKBN.Kaitori, SpdComm.HinDispRank.GenkaShn)
+                      nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", , , , , , , FK02.FK02Hin_SyokeihiParam.Normal, SpdComm.HinDispRank.GenkaShn)
                     End If
 
-                    If nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                    If nRtn = FK01.RTN_OK Then
 
                       m_MeisaiInput_Hin = gusrFK02_Hin
                       txtEditorStr_Cd.Text = gusrFK02_Hin.HIN_CD
@@ -494,11 +494,11 @@ Partial Public Class FRM_D31_001
                   '品コード先頭
                   gusrFK02_HinCdTop = HinCd_Bf
                   If sJyoutai = "114" Then
-                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , HinbutuKBN.Yotaku, SpdComm.HinDispRank.GenkaShn)
+                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , FK02.FK02Hin_SyokeihiParam.Syokeihi, SpdComm.HinDispRank.GenkaShn)
                   Else
-                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , HinbutuKBN.Kaitori, SpdComm.HinDispRank.GenkaShn)
+                    nRtn = FK02_Search_Hin(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, "", jyouken.SirskCd, jyouken.JigyouCd, , , , , , , FK02.FK02Hin_SyokeihiParam.Normal, SpdComm.HinDispRank.GenkaShn)
                   End If
-                  If nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                  If nRtn = FK01.RTN_OK Then
 
                     m_MeisaiInput_Hin = gusrFK02_Hin
                     txtEditorStr_Cd.Text = gusrFK02_Hin.HIN_CD
@@ -517,7 +517,7 @@ Partial Public Class FRM_D31_001
 
                     '倉庫抽出
                     nRtn = FK02_Search_Souko(txtEditorStr_Cd.Text.Trim, False, FK02.FK02Siyokbn.SiyoOn)
-                    If nRtn = CLS_FK_Lib.CommConst.C_OK Then
+                    If nRtn = FK01.RTN_OK Then
                       With m_MeisaiInput_Souko
                         .Initialize()
                         .SOUKO_CD = gusrFK02_Souko.SOUKO_CD.Trim

@@ -28,7 +28,7 @@ Partial Public Class FRM_D31_001
                 .BlankCellValue = ""
 
                 Dim i As Integer
-                For i = 0 To FRM_D31_001.fldId.Tsuki_Nai_Total
+                For i = 0 To fldId.HAIFU_KIN
                     With m_SpdInfo.Fld(i)
                         .Initialize()
                         .Nm = CType(i, FRM_D31_001.fldId).ToString()
@@ -37,7 +37,7 @@ Partial Public Class FRM_D31_001
                         .CanEditAsNewRow = False
 
                         Select Case i
-                            Case FRM_D31_001.fldId.Deliver 'チェックボックス
+                            Case fldId.DelChk 'チェックボックス
                                 .Retu = 0
                                 .Dan = 0
                                 .RowSpan = 2
@@ -46,201 +46,201 @@ Partial Public Class FRM_D31_001
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
 
-                            Case FRM_D31_001.fldId.Row_Num '行No
+                            Case fldId.HTU_NO '発注No
                                 .Retu = 1
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Tyoubo_Num '帳簿番号 '修正9
+                            Case fldId.HLINE_NO '発注行No
                                 .Retu = 1
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.Syoribi '処理日
+                            Case fldId.DENKU_RM '伝区
                                 .Retu = 2
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case FRM_D31_001.fldId.Denpyou_No '伝票番号
+                            Case fldId.HIN_CD '商品コード
                                 .Retu = 3
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case FRM_D31_001.fldId.Denpyou_Kubun '伝票区分
+                            Case fldId.HIN_NM1 '伝票区分
                                 .Retu = 3
                                 .Dan = 1
                                 .ColSpan = 2
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Nyuukou_Kubun '入庫区分
+                            Case fldId.KIKAKU '規格
                                 .Retu = 4
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Syuka_Kubun '出荷区分
+                            Case fldId.SOUKO_CD '倉庫コード
                                 .Retu = 5
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Kurasu_Name '蔵主名
+                            Case fldId.SOUKO_RM '倉庫名
                                 .Retu = 5
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Idou_Kubun '移動区分
+                            Case fldId.LOT_NO 'LOTNo
                                 .Retu = 6
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Idou_Name '移動先 移動元
+                            Case fldId.LOT_RENBAN 'LOT連番
                                 .Retu = 6
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Torihikisaki_Code '取引先
+                            Case fldId.SELL_BY_YMD '賞味期限
                                 .Retu = 7
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Torihikisaki_Name
+                            Case fldId.G_TANKA_FL
                                 .Retu = 8
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT_MID
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Nyuuko_Iriko
+                            Case fldId.IRI_SUR
                                 .Retu = 9
                                 .Dan = 0
 
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Syuko_Iriko
+                            Case fldId.CASE_SUR
                                 .Retu = 9
                                 .Dan = 1
 
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Jur '数量
+                            Case fldId.JUR '仕入重量
                                 .Retu = 10
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Sur_Anbun '数量
+                            Case fldId.JUR_TANI_NM '重量単位
                                 .Retu = 11
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Sur '数量
+                            Case fldId.SUR '仕入数量
                                 .Retu = 10
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Sur_Anbun2 '数量
+                            Case fldId.TANI_NM '単位
                                 .Retu = 11
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Gai_Tanka '外貨単価 '130E
+                            Case fldId.GAI_TANKA '外貨単価 '130E
                                 .Retu = 12
                                 .Dan = 0
 
                                 .CellStyleNm = C_STYLENAME_GAI_TANKA '130E
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Gai_Kin '外貨金額 '130E
+                            Case fldId.GAI_KIN '外貨金額 '130E
                                 .Retu = 12
                                 .Dan = 1
 
                                 .CellStyleNm = C_STYLENAME_GAI_KIN '130E
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Haifu_Tanka
+                            Case fldId.HAIFU_TANKA
                                 .Retu = 13
                                 .Dan = 0
 
                                 .CellStyleNm = C_STYLENAME_HAIFU_TANKA
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Tanka
+                            Case fldId.TANKA
                                 .Retu = 13
                                 .Dan = 1
 
                                 .CellStyleNm = C_STYLENAME_TANKA
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Kin '金額
+                            Case fldId.KIN '金額
                                 .Retu = 14
                                 .Dan = 1
 
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Group 'アイテムグループ
+                            Case fldId.BIKOU '備考1
                                 .Retu = 15
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case FRM_D31_001.fldId.Group_Name 'アイテムグループ
+                            Case fldId.BIKOU2 'アイテムグループ
                                 .Retu = 15
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
                                 .CanEditAsNewRow = True
 
-                            Case FRM_D31_001.fldId.Item_Num 'アイテム
+                            Case fldId.JYU_NO '受注No
                                 .Retu = 16
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_TEXT_RIGHT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Sireban 'アイテム
+                            Case fldId.JLINE_NO '受注行No
                                 .Retu = 16
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_INTEGER_HIDE_ZERO
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.Genka_Tanka_Inp_Flg 'チェックボックス
+                            Case fldId.CHECK_MK 'チェック
                                 .Retu = 17
                                 .Dan = 0
                                 .CellStyleNm = C_STYLENAME_CHK
                                 .ValueAsNewRow = False
                                 .CanEditAsNewRow = True
 
-                            Case FRM_D31_001.fldId.Biko '備考
+                            Case fldId.KAZEI_RM '課税区分
                                 .Retu = 17
                                 .Dan = 1
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Sagaku_Kin '差額
+                            Case fldId.HAIFUGO_KIN '配賦後金額
                                 .Retu = 18
                                 .Dan = 0
 
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Tsuki_Nai_Total '積上
+                            Case fldId.HAIFU_KIN '配賦金額
                                 .Retu = 18
                                 .Dan = 1
 
@@ -267,7 +267,7 @@ Partial Public Class FRM_D31_001
                 wColIdx = m_SpdInfo.ColCnt_Dsp
                 wDanIdx = -1
                 'スプレッドの属性に使用する項目（非表示項目）の設定
-                For i = FRM_D31_001.fldId.biDenpyou_Denpyou_Kbn To FRM_D31_001.fldId.Old_Zaiko_Kin
+                For i = fldId.MEI_SEQ To fldId.HtuKin
                     wDanIdx += 1
                     If wDanIdx > 1 Then
                         wDanIdx = 0
@@ -283,136 +283,136 @@ Partial Public Class FRM_D31_001
                         .CanEditAsNewRow = False
 
                         Select Case i
-                            Case FRM_D31_001.fldId.biDenpyou_Denpyou_Kbn
+                            Case fldId.MEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.biDenpyou_Denpyou_No
+                            Case fldId.HDATA_NO
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.biDenpyou_need_Inp_Sagaku
+                            Case fldId.HCNTER
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = -1
 
-                            Case FRM_D31_001.fldId.biDenpyou_Kbn2
+                            Case fldId.HMEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.biDenpyou_Denpyou_Date
+                            Case fldId.JDATA_NO
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.biCode_Kbn1
+                            Case fldId.JMEI_SEQ
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.biCode_Code
+                            Case fldId.DENKU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.biCode_Name
+                            Case fldId.Sou_JIGYOU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.biCode_Name_Kana
+                            Case fldId.KAZEI_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Zaiko_Tani_Kbn
+                            Case fldId.ZEIRIT
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.Nyuuko_Sagaku_Kin
+                            Case fldId.ZEIOFF
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Syuko_Sagaku_Kin
+                            Case fldId.ZEI
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Souko_Code
+                            Case fldId.HIN_SYU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Souko_Name
+                            Case fldId.HIN_SYU_BNR
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Lot_No
+                            Case fldId.Hin_JIGYOU_CD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Tanaoroshi_Kbn
+                            Case fldId.Hin_SYOKEIHI_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.Genka_Kbn
+                            Case fldId.Hin_LOT_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmLotFl.Normal
 
-                            Case FRM_D31_001.fldId.Nyuuko_Iriko_Sagaku_Kin
+                            Case fldId.Hin_TANI_JUR
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Syuko_Iriko_Sagaku_Kin
+                            Case fldId.Hin_HIRI_SUR
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Zaiko_Youhi_Kbn
+                            Case fldId.Hin_ZAIKO_YOUHI
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmZaikoYouhi.NotNeed
 
-                            Case FRM_D31_001.fldId.Himoduke_Kbn
+                            Case fldId.LotUriCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.Cab_Syori_Kbn
+                            Case fldId.LotNskCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.Cab_Syori_Seq
+                            Case fldId.LotPrdCnt
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.Cab_Syori_Name
+                            Case fldId.LOT_IN_YMD
                                 .CellStyleNm = C_STYLENAME_TEXT
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Cab_Syori_Section_No
+                            Case fldId.NYUUKA_FL
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = FKDef.genmNyuukaFl.Mi
 
-                            Case FRM_D31_001.fldId.Tougai_Zaiko_Siyou
+                            Case fldId.NyuukaCnt_Other
                                 .CellStyleNm = C_STYLENAME_INTEGER
                                 .ValueAsNewRow = 0
 
-                            Case FRM_D31_001.fldId.biSire_Zaiko_Su_Kbn
+                            Case fldId.NyuukaSur_Other
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.biSire_Zaiko_Jur_Kbn
+                            Case fldId.NyuukaJur_Other
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.biSire_Zaiko_Kin_Kbn
+                            Case fldId.NyuukaKin_Other
 
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.biDenpyou_Hako_Date
+                            Case fldId.HMeiNoukiYmd
                                 .CellStyleNm = C_STYLENAME_YMD
                                 .ValueAsNewRow = ""
 
-                            Case FRM_D31_001.fldId.Old_Zaiko_Su
+                            Case fldId.HtuSur
                                 .CellStyleNm = C_STYLENAME_SUR
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Old_Zaiko_Jur
+                            Case fldId.HtuJur
                                 .CellStyleNm = C_STYLENAME_JUR
                                 .ValueAsNewRow = 0D
 
-                            Case FRM_D31_001.fldId.Old_Zaiko_Kin
+                            Case fldId.HtuKin
                                 .CellStyleNm = C_STYLENAME_KIN
                                 .ValueAsNewRow = 0D
 
@@ -478,32 +478,32 @@ Partial Public Class FRM_D31_001
             PO_ErrMsg = ""
 
             '枝番タイトルの設定
-            With m_SpdInfo.Fld(fldId.Nyuukou_Kubun)
+            With m_SpdInfo.Fld(fldId.KIKAKU)
                 spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = gstrKIKAKU_TITLE
             End With
 
             If gunyUSE_SOUKO <> genmKyokaKbn.Ari Then  '0:あり 1:なし
                 '倉庫使用なしの場合
 
-                With m_SpdInfo.Fld(fldId.Kurasu_Name)
+                With m_SpdInfo.Fld(fldId.SOUKO_RM)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                m_SpdInfo.Fld(fldId.Syuka_Kubun).IsYuko = False
-                m_SpdInfo.Fld(fldId.biCode_Name).IsYuko = False
+                m_SpdInfo.Fld(fldId.SOUKO_CD).IsYuko = False
+                m_SpdInfo.Fld(fldId.Sou_JIGYOU_CD).IsYuko = False
             End If
 
             If gunyUSE_IRISU_CASE <> genmKyokaKbn.Ari Then   '0:あり 1:なし
                 '入り数(ケース)使用なしの場合
-                With m_SpdInfo.Fld(fldId.Nyuuko_Iriko)
+                With m_SpdInfo.Fld(fldId.IRI_SUR)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True
                     spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = ""
                 End With
-                With m_SpdInfo.Fld(fldId.Syuko_Iriko)
+                With m_SpdInfo.Fld(fldId.CASE_SUR)
                     .IsYuko = False
                     .IsDisp = False
                     .IsSkip = True

@@ -64,6 +64,19 @@ Partial Public Class FRM_D31_001
 
     Private Const C_SIR_DENPYOUZEI_HINMEI As String = "消費税"
 
+    '合計計算で掛・諸経費に振り分ける伝区（RefreshTotal, AddToTotalByZeirit）
+    Private Const KAKE_DR As String = "110"
+    Private Const KAKE_CR As String = "111"
+    Private Const SIHA_KAKE_DR As String = "112"
+    Private Const SIHA_KAKE_CR As String = "113"
+    Private Const MAE_CR As String = "131"
+    Private Const MAE_DR As String = "114"
+
+    '明細の税率（スプレッドの ZEIRIT 列）が 0 の行
+    Private Enum KAZEI_KBN_SPD
+        SotoKazei = 0
+    End Enum
+
     Private Const C_HTUDSP_PGID As String = "D21S"
     Private Const C_JYUDSP_PGID As String = "D06S"
     Private Const C_SIRMST_PGID As String = "M42"

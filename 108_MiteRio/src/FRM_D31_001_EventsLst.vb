@@ -222,7 +222,7 @@ Partial Public Class FRM_D31_001
     End Sub
 
     Private Sub txtHtuNo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtHtuNo.KeyDown
-        Dim ShR_HTUxxx As New List(Of FK03Htu.gtypFK03Htu)                            '発注データ参照戻り用（変数領域）
+        Dim ShR_HTUxxx As New List(Of FK03Htu.HtuRecord)                            '発注データ参照戻り用（変数領域）
         Select Case e.KeyCode
             Case Keys.Enter
                 If m_Mode = MyMode.Add_1 Then

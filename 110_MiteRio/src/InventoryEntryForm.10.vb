@@ -22,13 +22,13 @@ Partial Public Class InventoryEntryForm
             PO_ErrMsg = ""
 
             '電区コンボ
-            If cboSyoriKbn.SelectedIndex = enSyoriKbn.SonotaHenkou Then
+            If cboSyoriKbn.SelectedIndex = SyoriKbnIdx.Tana Then
                 ' Only the code in the selected item's Tag is listed here, and the initial index
                 ' is left unchanged.
                 If FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, PO_ErrMsg, 1, _
                                     "(C06.DENKU_CD IN ('" & CStr(cboSyoriKbn.SelectedItem.Tag) & "'))", False) < 0 Then Exit Try
 
-            ElseIf cboSyoriKbn.SelectedIndex = enSyoriKbn.ZaikoChousei Then
+            ElseIf cboSyoriKbn.SelectedIndex = SyoriKbnIdx.Furi Then
                 '在庫調整処理のとき、711(( 減)調整),712((増)調整),790(その他どっちか)から選択）
                 If FK07_SetDenkuLst("7", m_Denku, cboEditor_Denku, PO_ErrMsg, 1, _
                                     "(C06.DENKU_CD IN ('711','712', '790'))", False) < 0 Then Exit Try
@@ -44,29 +44,29 @@ Partial Public Class InventoryEntryForm
             End If
 
             '入出庫数量,重量 ヘッダー処理
-            If cboSyoriKbn.SelectedIndex = enSyoriKbn.ZaikoChousei Then
+            If cboSyoriKbn.SelectedIndex = SyoriKbnIdx.Furi Then
                 ' The full weight column is visible only for stock adjustment.
-                spd1_Main.Columns(m_SpdInfo.Fld(spd1_enc.FULL_WEIGHT).Retu).Visible = True
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Retu).Visible = True
             Else
-                spd1_Main.Columns(m_SpdInfo.Fld(spd1_enc.FULL_WEIGHT).Retu).Visible = False
+                spd1_Main.Columns(m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Retu).Visible = False
             End If
             ' Stock adjustment and any type not listed here fall to Case Else and get the plain
             ' heading.
-            With m_SpdInfo.Fld(spd1_enc.SURYO)
+            With m_SpdInfo.Fld(fldId.SUR)
                 Select Case cboSyoriKbn.SelectedIndex
-                    Case enSyoriKbn.NyusyutuCho : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入出庫数量"
-                    Case enSyoriKbn.Nyusyu : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入庫数量"
-                    Case enSyoriKbn.Syukko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "出庫数量"
-                    Case enSyoriKbn.SonotaHenkou : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "差異(出庫)数量"
+                    Case SyoriKbnIdx.NyuSyukko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入出庫数量"
+                    Case SyoriKbnIdx.Nyuuko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入庫数量"
+                    Case SyoriKbnIdx.Syukko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "出庫数量"
+                    Case SyoriKbnIdx.Tana : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "差異(出庫)数量"
                     Case Else : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "数量"
                 End Select
             End With
-            With m_SpdInfo.Fld(spd1_enc.WEIGHT)
+            With m_SpdInfo.Fld(fldId.JUR)
                 Select Case cboSyoriKbn.SelectedIndex
-                    Case enSyoriKbn.NyusyutuCho : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入出庫重量"
-                    Case enSyoriKbn.Nyusyu : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入庫重量"
-                    Case enSyoriKbn.Syukko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "出庫重量"
-                    Case enSyoriKbn.SonotaHenkou : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "差異(出庫)重量"
+                    Case SyoriKbnIdx.NyuSyukko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入出庫重量"
+                    Case SyoriKbnIdx.Nyuuko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "入庫重量"
+                    Case SyoriKbnIdx.Syukko : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "出庫重量"
+                    Case SyoriKbnIdx.Tana : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "差異(出庫)重量"
                     Case Else : spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "重量"
                 End Select
             End With
@@ -269,7 +269,7 @@ Partial Public Class InventoryEntryForm
             End If
 
             '処理区分
-            If cboSyoriKbn.SelectedIndex = enSyoriKbn.Not_Select Then
+            If cboSyoriKbn.SelectedIndex = SyoriKbnIdx.UnKnown Then
                 PO_FocusCtl = cboSyoriKbn
                 PO_ErrMsg = "処理区分を選択して下さい。"
                 Exit Try
@@ -277,7 +277,7 @@ Partial Public Class InventoryEntryForm
 
             '2018/8/31【BTS-133】２．倉庫未入力対応(追加)------------------------------------------------------(S)
             Select Case cboSyoriKbn.SelectedIndex
-                Case enSyoriKbn.Nyusyu
+                Case SyoriKbnIdx.Nyuuko
                     'Add 2018/3/22 入庫時は入庫倉庫入力必須
                     If txtNyuSoukoCd.Text = "" Then
                         PO_FocusCtl = txtNyuSoukoCd
@@ -290,7 +290,7 @@ Partial Public Class InventoryEntryForm
                         lblSyuSoukoRm.Text = ""
                     End If
 
-                Case enSyoriKbn.Syukko
+                Case SyoriKbnIdx.Syukko
                     'Add 2018/3/22 出庫時は出庫倉庫入力必須
                     If txtSyuSoukoCd.Text = "" Then
                         PO_FocusCtl = txtSyuSoukoCd
@@ -303,7 +303,7 @@ Partial Public Class InventoryEntryForm
                         lblNyuSoukoRm.Text = ""
                     End If
 
-                Case enSyoriKbn.NyusyutuCho
+                Case SyoriKbnIdx.NyuSyukko
                     'Add 2018/3/22 入出庫時は入庫,出庫倉庫入力必須
                     If txtNyuSoukoCd.Text = "" Then
                         PO_FocusCtl = txtNyuSoukoCd

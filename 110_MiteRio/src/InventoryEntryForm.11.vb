@@ -468,7 +468,7 @@ Partial Public Class InventoryEntryForm
                         AndAlso WW_G_HouCD <> Nothing Then
 
                         Select Case WW_G_HouCD
-                            Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.TyouSyuZaiko, FKDef.genmGenkaHou.TyouSyuStd
+                            Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.SoukoMovingAvg, FKDef.genmGenkaHou.MonthAvg
                                 WW_GenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, WW_IntVal + .Fld(34).Dan, .Fld(34).Retu)
                             Case Else
                                 '基本的に何もしない

@@ -405,8 +405,8 @@ Partial Public Class InventoryEntryForm
             With m_SpdInfo
                 ''操作行の商品コードを取得する
                 strHinCd = SpdComm.GetCellValue_String(spd1_Main, _
-                                                       PI_FirstRow + .Fld(Col.HinCd).Dan, _
-                                                       .Fld(Col.HinCd).Retu)
+                                                       PI_FirstRow + .Fld(fldId.HIN_CD).Dan, _
+                                                       .Fld(fldId.HIN_CD).Retu)
 
                 ''デフォルトの作業倉庫コードを設定する
                 If cboSyoriKbn.SelectedIndex = 1 Then
@@ -416,8 +416,8 @@ Partial Public Class InventoryEntryForm
                 ElseIf cboSyoriKbn.SelectedIndex = 4 Then
                     '販売変更処理
                     strSoukoCd = SpdComm.GetCellValue_String(spd1_Main, _
-                                                             PI_FirstRow + m_SpdInfo.Fld(Col.SoukoCd2).Dan, _
-                                                             m_SpdInfo.Fld(Col.SoukoCd2).Retu)
+                                                             PI_FirstRow + m_SpdInfo.Fld(fldId.SOUKO_CD).Dan, _
+                                                             m_SpdInfo.Fld(fldId.SOUKO_CD).Retu)
 
                 Else
                     ' Every index other than 1 and 4, including transfer, starts from the outgoing
@@ -590,18 +590,18 @@ Partial Public Class InventoryEntryForm
                             Dim decGCurJur As Decimal
 
 
-                            blnDelData = SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(Col.DelCheck).Dan, .Fld(Col.DelCheck).Retu)
-                            strHinKanLot = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(Col.HinKanLot).Dan, .Fld(Col.HinKanLot).Retu)
-                            strHinCd = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(Col.HinCd).Dan, .Fld(Col.HinCd).Retu)
-                            strLotNo = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(Col.Lot_No).Dan, .Fld(Col.Lot_No).Retu)
-                            strLotRenban = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(Col.Lot_Renban).Dan, .Fld(Col.Lot_Renban).Retu)
-                            strMyYmd_SellBy = SpdComm.GetCellValue_Date(spd1_Main, i + .Fld(Col.Lot_SellBy).Dan, .Fld(Col.Lot_SellBy).Retu)
-                            strBikou = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(Col.Bikou).Dan, .Fld(Col.Bikou).Retu)
-                            strBikou2 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(Col.Bikou2).Dan, .Fld(Col.Bikou2).Retu)
+                            blnDelData = SpdComm.GetCellValue_Boolean(spd1_Main, i + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
+                            strHinKanLot = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
+                            strHinCd = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
+                            strLotNo = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.LOT_NO).Dan, .Fld(fldId.LOT_NO).Retu)
+                            strLotRenban = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.LOT_RENBAN).Dan, .Fld(fldId.LOT_RENBAN).Retu)
+                            strMyYmd_SellBy = SpdComm.GetCellValue_Date(spd1_Main, i + .Fld(fldId.SELL_BY_YMD).Dan, .Fld(fldId.SELL_BY_YMD).Retu)
+                            strBikou = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.BIKOU).Dan, .Fld(fldId.BIKOU).Retu)
+                            strBikou2 = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(fldId.BIKOU2).Dan, .Fld(fldId.BIKOU2).Retu)
 
-                            decSur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(Col.Suryou).Dan, .Fld(Col.Suryou).Retu)
-                            decJur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(Col.Juryou).Dan, .Fld(Col.Juryou).Retu)
-                            decGCurJur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(Col.GenTanka_Jyu).Dan, .Fld(Col.GenTanka_Jyu).Retu)
+                            decSur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.SUR).Dan, .Fld(fldId.SUR).Retu)
+                            decJur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.JUR).Dan, .Fld(fldId.JUR).Retu)
+                            decGCurJur = SpdComm.GetCellValue_Decimal(spd1_Main, i + .Fld(fldId.TANKA).Dan, .Fld(fldId.TANKA).Retu)
 
                             ' Deleted rows, rows for other items and rows with a blank lot number
                             ' are ignored.

@@ -270,7 +270,7 @@ Exit_Function:
             End With
 
             ' A nonzero dialog result returns -255 without a message.
-            If ShowSansyo(Me, "伝票No", TmpColStyles, ArgDataLst, PO_SelIdx) <> 0 Then
+            If FK05.ShowSansyo(Me, "伝票No", TmpColStyles, ArgDataLst, PO_SelIdx) <> 0 Then
                 GoTo Exit_Function
             End If
 

@@ -39,7 +39,7 @@ Partial Public Class InventoryEntryForm
         Try
 
             '電区
-            With m_SpdInfo.Fld(genmSpdCol.DenKuKbn)
+            With m_SpdInfo.Fld(fldId.DENKU_CD)
                 ' Each record spans several sheet rows. PI_FirstRow is the record's first row, and
                 ' Fld supplies the row offset (.Dan) and column (.Retu) of each field.
                 strSyoriKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
@@ -51,13 +51,13 @@ Partial Public Class InventoryEntryForm
             If (cboSyoriKbn.SelectedIndex = 1 Or _
                 (cboSyoriKbn.SelectedIndex = 4 And strSyoriKbn = "711") = True) Then
                 '入庫
-                With m_SpdInfo.Fld(genmSpdCol.HinnmCD)
+                With m_SpdInfo.Fld(fldId.HIN_CD)
                     strHinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With m_SpdInfo.Fld(genmSpdCol.LotNo)
+                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                     strWkLotNo = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With m_SpdInfo.Fld(genmSpdCol.SellByYmd)
+                With m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                     strWkSellByYmd = SpdComm.GetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -79,20 +79,20 @@ Partial Public Class InventoryEntryForm
                 End If
 
 
-                With m_SpdInfo.Fld(genmSpdCol.LotNo)
+                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, strLotNo, PO_bIsUpdCell)
                 End With
-                With m_SpdInfo.Fld(genmSpdCol.SellByYmd)
+                With m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, strWkSellByYmd, PO_bIsUpdCell)
                 End With
 
             Else
 
 
-                With m_SpdInfo.Fld(genmSpdCol.HinnmCD)
+                With m_SpdInfo.Fld(fldId.HIN_CD)
                     strHinCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
-                With m_SpdInfo.Fld(genmSpdCol.TaniCD)
+                With m_SpdInfo.Fld(fldId.G_TANKA_FL)
                     strTanniKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -120,33 +120,33 @@ Partial Public Class InventoryEntryForm
                 End If
 
 
-                With m_SpdInfo.Fld(genmSpdCol.LotNo)
+                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, strLotNo, PO_bIsUpdCell)
                 End With
 
-                With m_SpdInfo.Fld(genmSpdCol.SellByYmd)
+                With m_SpdInfo.Fld(fldId.SELL_BY_YMD)
                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + .Dan, .Retu, strWkSellByYmd, PO_bIsUpdCell)
                 End With
 
                 '原単価
-                With m_SpdInfo.Fld(genmSpdCol.GnTnk)
+                With m_SpdInfo.Fld(fldId.TANKA)
                     ' The cost change is tracked in a local flag, separate from PO_bIsUpdCell. The
                     ' amount is then recalculated only when the cost cell really changed, and the
                     ' caller sees only lot and date changes.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decGenTanka, bIsUpdCell)
                 End With
                 '規格
-                With m_SpdInfo.Fld(genmSpdCol.KikakuCD)
+                With m_SpdInfo.Fld(fldId.KIKAKU)
                     ' These cells are written without a change flag, so they never trigger a
                     ' recalculation.
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, m_MeisaiInput_LotNo.KIKAKU)
                 End With
                 '単位名
-                With m_SpdInfo.Fld(genmSpdCol.TaniNm)
+                With m_SpdInfo.Fld(fldId.TANI_NM)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, m_MeisaiInput_LotNo.TANI_NM)
                 End With
                 '入庫日
-                With m_SpdInfo.Fld(genmSpdCol.NyuukoDt)
+                With m_SpdInfo.Fld(fldId.LOT_IN_YMD)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, m_MeisaiInput_LotNo.LOT_IN_YMD)
                 End With
 
@@ -187,16 +187,16 @@ Partial Public Class InventoryEntryForm
 
         Try
             '入数
-            With m_SpdInfo.Fld(genmSpdCol.IriSuu)
+            With m_SpdInfo.Fld(fldId.IRI_SUR)
                 IriSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             'ケース数
-            With m_SpdInfo.Fld(genmSpdCol.CaseSuu)
+            With m_SpdInfo.Fld(fldId.CASE_SUR)
                 CaseSuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '総数（数量）
             AutoCalc_Sur(IriSuu, CaseSuu, MazeSuu)
-            With m_SpdInfo.Fld(genmSpdCol.Suuryo)
+            With m_SpdInfo.Fld(fldId.SUR)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, MazeSuu, bIsUpdCell)
             End With
 
@@ -235,21 +235,21 @@ Partial Public Class InventoryEntryForm
         Try
 
             '単位区分
-            With m_SpdInfo.Fld(genmSpdCol.TaniCD)
+            With m_SpdInfo.Fld(fldId.G_TANKA_FL)
                 strTaniKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '数量
-            With m_SpdInfo.Fld(genmSpdCol.Suuryo)
+            With m_SpdInfo.Fld(fldId.SUR)
                 decSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '単価_小数点以下桁数
-            decTnkHsuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdCol.TnkHsuu).Dan, m_SpdInfo.Fld(genmSpdCol.TnkHsuu).Retu)
+            decTnkHsuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Dan, m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Retu)
             '金額端数処理区分
-            kngHsuFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdCol.KngHsuFl).Dan, m_SpdInfo.Fld(genmSpdCol.KngHsuFl).Retu))
+            kngHsuFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_KNG_HSU_FL).Dan, m_SpdInfo.Fld(fldId.Hin_KNG_HSU_FL).Retu))
             '原単価
-            With m_SpdInfo.Fld(genmSpdCol.GnTnk)
+            With m_SpdInfo.Fld(fldId.TANKA)
                 decGTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
@@ -258,16 +258,16 @@ Partial Public Class InventoryEntryForm
             ' The weight is recomputed before the amount because AutoCalc_Kin takes the new
             ' weight. Swapping these steps would price the row on the old weight.
             AutoCalc_Jur(decTnkHsuu, decSur, decJyuuRyou)
-            With m_SpdInfo.Fld(genmSpdCol.JuuRyou)
+            With m_SpdInfo.Fld(fldId.JUR)
                 ' It is written with False so that writing the weight does not start the
                 ' weight-change path as well.
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdCol.JuuRyou).Dan, m_SpdInfo.Fld(genmSpdCol.JuuRyou).Retu, decJyuuRyou, False)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, decJyuuRyou, False)
             End With
 
             '金額更新（単価*数量）
             AutoCalc_Kin(strTaniKbn, decSur, decJyuuRyou, decGTanka, kngHsuFl, Kin)
-            With m_SpdInfo.Fld(genmSpdCol.GnkKin)
-                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdCol.GnkKin).Dan, m_SpdInfo.Fld(genmSpdCol.GnkKin).Retu, Kin, False)
+            With m_SpdInfo.Fld(fldId.KIN)
+                SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.KIN).Dan, m_SpdInfo.Fld(fldId.KIN).Retu, Kin, False)
             End With
 
             ' Totals are refreshed whenever requested, even if neither weight nor amount changed.
@@ -304,35 +304,35 @@ Partial Public Class InventoryEntryForm
 
         Try
             '単位区分
-            With m_SpdInfo.Fld(genmSpdCol.TaniCD)
+            With m_SpdInfo.Fld(fldId.G_TANKA_FL)
                 strTaniKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '重量
-            With m_SpdInfo.Fld(genmSpdCol.JuuRyou)
+            With m_SpdInfo.Fld(fldId.JUR)
                 ' Here the weight is the value the user entered and is not recomputed from
                 ' quantity. Only the amount follows it.
                 decJyuuRyou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '数量
-            With m_SpdInfo.Fld(genmSpdCol.Suuryo)
+            With m_SpdInfo.Fld(fldId.SUR)
                 decSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '単価_小数点以下桁数
-            decTnkHsuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdCol.TnkHsuu).Dan, m_SpdInfo.Fld(genmSpdCol.TnkHsuu).Retu)
+            decTnkHsuu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Dan, m_SpdInfo.Fld(fldId.Hin_TANI_JUR).Retu)
             '金額端数処理区分
-            kngHsuFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdCol.KngHsuFl).Dan, m_SpdInfo.Fld(genmSpdCol.KngHsuFl).Retu))
+            kngHsuFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_KNG_HSU_FL).Dan, m_SpdInfo.Fld(fldId.Hin_KNG_HSU_FL).Retu))
             '単価
-            With m_SpdInfo.Fld(genmSpdCol.GnTnk)
+            With m_SpdInfo.Fld(fldId.TANKA)
                 decTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '金額更新（単価*数量）
             Dim Kin As Decimal
             AutoCalc_Kin(strTaniKbn, decSur, decJyuuRyou, decTanka, kngHsuFl, Kin)
-            With m_SpdInfo.Fld(genmSpdCol.GnkKin)
+            With m_SpdInfo.Fld(fldId.KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, Kin, False)
             End With
 
@@ -394,31 +394,31 @@ Partial Public Class InventoryEntryForm
                 Dim lotfl As FKDef.genmLotFl
 
                 '電区名を取得するための電区区分を取得する
-                With m_SpdInfo.Fld(genmSpdCol.DenKuKbn)
+                With m_SpdInfo.Fld(fldId.DENKU_CD)
                     strDenkuCd = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
                 'IndexNoを取得
                 Call FK07.FK07_GetDenkuIdx(m_Denku, strDenkuCd)
 
                 '商品CD
-                With m_SpdInfo.Fld(genmSpdCol.SyouhnCD)
+                With m_SpdInfo.Fld(fldId.HIN_CD)
                     strWkTorihiki = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 'LOT連番
-                With m_SpdInfo.Fld(genmSpdCol.LotNo)
+                With m_SpdInfo.Fld(fldId.LOT_RENBAN)
                     intWkLotRenban = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '入数
                 Dim decIriSu As Decimal
-                With m_SpdInfo.Fld(genmSpdCol.IriSuu)
+                With m_SpdInfo.Fld(fldId.IRI_SUR)
                     decIriSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 'ケース数
                 Dim decCaseSu As Decimal
-                With m_SpdInfo.Fld(genmSpdCol.CaseSuu)
+                With m_SpdInfo.Fld(fldId.CASE_SUR)
                     decCaseSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
@@ -426,38 +426,38 @@ Partial Public Class InventoryEntryForm
                 Dim decLotKariSu As Decimal = 0
                 Dim decLotKariJuuryou As Decimal = 0
 
-                With m_SpdInfo.Fld(genmSpdCol.Suuryo)
+                With m_SpdInfo.Fld(fldId.SUR)
                     decLotKariSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
-                With m_SpdInfo.Fld(genmSpdCol.JuuRyou)
+                With m_SpdInfo.Fld(fldId.JUR)
                     decLotKariJuuryou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '単位区分
-                With m_SpdInfo.Fld(genmSpdCol.TaniCD)
+                With m_SpdInfo.Fld(fldId.G_TANKA_FL)
                     strTanniKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '単価
-                With m_SpdInfo.Fld(genmSpdCol.GnTnk)
+                With m_SpdInfo.Fld(fldId.TANKA)
                     decTnk = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
                 '原価方法(LOT原価区分)(変更時に変わる可能性があるため再取得)
-                With m_SpdInfo.Fld(genmSpdCol.GnkHhu)
+                With m_SpdInfo.Fld(fldId.Hin_GENKA_HOU)
                     ' The cost method is read from the row, not from PI_HinStruct, so a method
                     ' changed on the row is honoured.
                     strGenkaHou = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu))
                 End With
 
                 '金額端数処理区分 
-                With m_SpdInfo.Fld(genmSpdCol.KngHsuFl)
+                With m_SpdInfo.Fld(fldId.Hin_KNG_HSU_FL)
                     strKngHsuFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu))
                 End With
 
                 'Lot区分
-                With m_SpdInfo.Fld(genmSpdCol.LotKbn)
+                With m_SpdInfo.Fld(fldId.Hin_LOT_FL)
                     lotfl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu))
                 End With
 
@@ -468,9 +468,9 @@ Partial Public Class InventoryEntryForm
                     Else
                         decKin = PI_HinStruct.HGEN_TNK_NUKI
                     End If
-                    With m_SpdInfo.Fld(genmSpdCol.Kin)
-                        ' The standard cost is also written to the Kin column. The stock-cost
-                        ' branch writes to Kin1 instead, so each column holds only its own
+                    With m_SpdInfo.Fld(fldId.GenTnk_Standard)
+                        ' The standard cost is also written to the GenTnk_Standard field. The stock-cost
+                        ' branch writes to GenTnk_Zaiko instead, so each column holds only its own
                         ' method's cost.
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decKin, False)
                     End With
@@ -482,7 +482,7 @@ Partial Public Class InventoryEntryForm
                     Else
                         decJuryoutanka = PI_HinStruct.ZAIKO_TNK_NUKI
                     End If
-                    With m_SpdInfo.Fld(genmSpdCol.Kin1)
+                    With m_SpdInfo.Fld(fldId.GenTnk_Zaiko)
                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decJuryoutanka, False)
                     End With
                     decTnk = decJuryoutanka
@@ -511,7 +511,7 @@ Partial Public Class InventoryEntryForm
 
 
                 '原価方法(LOT原価区分)(変更時に変わる可能性があるため再取得)
-                With m_SpdInfo.Fld(genmSpdCol.GnkHhu)
+                With m_SpdInfo.Fld(fldId.Hin_GENKA_HOU)
                     strGenkaHou = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Dan, .Retu))
                 End With
 
@@ -523,15 +523,15 @@ Partial Public Class InventoryEntryForm
 
 
                 '数量
-                With m_SpdInfo.Fld(genmSpdCol.Suuryo)
+                With m_SpdInfo.Fld(fldId.SUR)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decLotKariSu, False)
                 End With
                 '単価
-                With m_SpdInfo.Fld(genmSpdCol.GnTnk)
+                With m_SpdInfo.Fld(fldId.TANKA)
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, decTnk, False)
                 End With
                 '金額
-                With m_SpdInfo.Fld(genmSpdCol.GnkKin)
+                With m_SpdInfo.Fld(fldId.KIN)
                     ' No total refresh happens here, unlike the quantity, weight and cost paths.
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, kin, bIsUpdCell)
                 End With
@@ -568,30 +568,30 @@ Partial Public Class InventoryEntryForm
         Try
 
             '単位区分
-            With m_SpdInfo.Fld(genmSpdCol.TaniCD)
+            With m_SpdInfo.Fld(fldId.G_TANKA_FL)
                 strTaniKbn = SpdComm.GetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '重量
-            With m_SpdInfo.Fld(genmSpdCol.JuuRyou)
+            With m_SpdInfo.Fld(fldId.JUR)
                 decJuuryou = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '数量
-            With m_SpdInfo.Fld(genmSpdCol.Suuryo)
+            With m_SpdInfo.Fld(fldId.SUR)
                 decSur = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
             '単価
-            With m_SpdInfo.Fld(genmSpdCol.GnTnk)
+            With m_SpdInfo.Fld(fldId.TANKA)
                 decTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
             End With
 
             '金額端数処理区分
-            kngHsuFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(genmSpdCol.KngHsuFl).Dan, m_SpdInfo.Fld(genmSpdCol.KngHsuFl).Retu))
+            kngHsuFl = CInt(SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.Hin_KNG_HSU_FL).Dan, m_SpdInfo.Fld(fldId.Hin_KNG_HSU_FL).Retu))
 
             '金額更新（単価*数量）
             Dim Kin As Decimal
             AutoCalc_Kin(strTaniKbn, decSur, decJuuryou, decTanka, kngHsuFl, Kin)
-            With m_SpdInfo.Fld(genmSpdCol.GnkKin)
+            With m_SpdInfo.Fld(fldId.KIN)
                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu, Kin, bIsUpdCell)
             End With
 

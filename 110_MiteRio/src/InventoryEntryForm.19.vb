@@ -224,10 +224,10 @@ Partial Public Class InventoryEntryForm
             ' Smtpサーバに接続
             Select Case gunyMAIL_SECURITY
                 Case genmMailSecurity.SSL
-                    client.Connect(gunySMTP_SERVER, gunyPORT, MailKit.Security.SecureSocketOptions.SslOnConnect)
+                    client.Connect(gunySMTP_SERVER, CInt(gunyPORT), MailKit.Security.SecureSocketOptions.SslOnConnect)
 
                 Case Else
-                    client.Connect(gunySMTP_SERVER, gunyPORT, MailKit.Security.SecureSocketOptions.StartTls)
+                    client.Connect(gunySMTP_SERVER, CInt(gunyPORT), MailKit.Security.SecureSocketOptions.StartTls)
             End Select
 
             ' Smtp認証

@@ -44,7 +44,7 @@ Partial Public Class InventoryEntryForm
         Handles txtDenNo.KeyDown
 
         Dim iRtn As Integer
-        Dim Denpyos As New List(Of gtypFK03Nsk)
+        Dim Denpyos As New List(Of FK03Nsk.WarehouseSlipRow)
 
         Select Case e.KeyCode
             Case Keys.Enter
@@ -55,7 +55,7 @@ Partial Public Class InventoryEntryForm
                 e.Handled = True
 
                 '参照画面からスタート
-                Dim ret As Integer = ShowSansyo(Me, Denpyos, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
+                Dim ret As Integer = FK03Nsk.ShowSansyo(Me, Denpyos, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
                 ' Brings this screen back to the top after the lookup window closes.
                 FK01.FK01_FncToTopGamen(Me.Handle, "")
 
@@ -67,7 +67,7 @@ Partial Public Class InventoryEntryForm
                 End If
 
                 ' The lookup fills Denpyos, and its first entry is the chosen slip.
-                txtDenNo.Text = Denpyos(0).DEN_NO
+                txtDenNo.Text = Denpyos(0).SlipNo
                 txtDenNo.Modified = False
                 ' In AddEntry mode only the slip number is copied. The kind, the warehouses and
                 ' m_Target.DATA_NO are left as they are.
@@ -78,9 +78,9 @@ Partial Public Class InventoryEntryForm
                         txtSyuSoukoCd.Text = .SYUSOUKO_CD
                         txtSyuSoukoCd.Modified = False
                         lblSyuSoukoRm.Text = .SYUSOUKO_RM
-                        txtNyuSoukoCd.Text = .NYUSOUKO_CD
+                        txtNyuSoukoCd.Text = .InWarehouseCode
                         txtNyuSoukoCd.Modified = False
-                        lblNyuSoukoRm.Text = .NYUSOUKO_RM
+                        lblNyuSoukoRm.Text = .InWarehouseRemark
                     End With
                     m_Target.DATA_NO = Denpyos(0).DATA_NO
                 End If
@@ -117,20 +117,20 @@ Partial Public Class InventoryEntryForm
 
         '未入力ならば参照画面からスタート
         If Trim(txtDenNo.Text) = "" Then
-            iRtn = ShowSansyo(Me, Denpyos, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
+            iRtn = FK03Nsk.ShowSansyo(Me, Denpyos, False, False, FK03Nsk.genmFK03NskInitialCond_LogData.OutOfUse)
             FK01.FK01_FncToTopGamen(Me.Handle, "")
             If iRtn = 0 Then
                 With Denpyos(0)
-                    txtDenNo.Text = .DEN_NO
+                    txtDenNo.Text = .SlipNo
                     txtDenNo.Modified = False
                     cboSyoriKbn.SelectedIndex = GetSyoriKbnIdx(.DENKU_CD)
                     ChangeSoukoVisible(.DENKU_CD)
                     txtSyuSoukoCd.Text = .SYUSOUKO_CD
                     txtSyuSoukoCd.Modified = False
                     lblSyuSoukoRm.Text = .SYUSOUKO_RM
-                    txtNyuSoukoCd.Text = .NYUSOUKO_CD
+                    txtNyuSoukoCd.Text = .InWarehouseCode
                     txtNyuSoukoCd.Modified = False
-                    lblNyuSoukoRm.Text = .NYUSOUKO_RM
+                    lblNyuSoukoRm.Text = .InWarehouseRemark
                 End With
                 m_Target.DATA_NO = Denpyos(0).DATA_NO
                 m_bAutoDenpyoBox = True

@@ -104,7 +104,7 @@ Partial Public Class InventoryEntryForm
                 ' setting turns that column on. Otherwise the label is blanked, which overrides
                 ' the text set above.
                 If iFldIdx = 13 OrElse iFldIdx = 15 Then
-                    lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(EnmSettei.gi_Hyoji_Ireme_J154), lblSetumei.Text, "")
+                    lblSetumei.Text = If(g_Settei.Hyoji_ItemValue(enmSettei_Hyoji.Hyoji_JUR), lblSetumei.Text, "")
                 End If
         End Select
     End Sub

@@ -106,16 +106,16 @@ Partial Public Class InventoryEntryForm
                         Exit Try
                     End If
 
-                    ' The sign of the grid total depends on the selected process. Transfer and
-                    ' HinKasseiZumi add it. Stock adjustment subtracts it when PI_CalcKbn is 1
+                    ' The sign of the grid total depends on the selected process. Furi and
+                    ' Nyuuko add it. NyuSyukko subtracts it when PI_CalcKbn is 1
                     ' (the default) and adds it otherwise. Every other process subtracts it.
-                    ' SelectedIndex is compared with enmSyoriKbn values, so the combo items must
+                    ' SelectedIndex is compared with SyoriKbnIdx values, so the combo items must
                     ' stay in enum order.
                     Select Case cboSyoriKbn.SelectedIndex
-                        Case enmSyoriKbn.SoukoIdo
+                        Case SyoriKbnIdx.Furi
                             SumRec.SUR += MeiSur
                             SumRec.JUR += MeiJur
-                        Case enmSyoriKbn.Zaiko_Sei
+                        Case SyoriKbnIdx.NyuSyukko
                             If PI_CalcKbn = 1 Then
                                 SumRec.SUR -= MeiSur
                                 SumRec.JUR -= MeiJur
@@ -124,7 +124,7 @@ Partial Public Class InventoryEntryForm
                                 SumRec.JUR += MeiJur
                             End If
 
-                        Case enmSyoriKbn.HinKasseiZumi
+                        Case SyoriKbnIdx.Nyuuko
                             SumRec.SUR += MeiSur
                             SumRec.JUR += MeiJur
                         Case Else
@@ -279,12 +279,12 @@ Partial Public Class InventoryEntryForm
                         ' These are the same sign rules as the lot version. Both the ledger total
                         ' and the total used for available stock get the same adjustment, so
                         ' current and available stock move together.
-                        Case enmSyoriKbn.SoukoIdo
+                        Case SyoriKbnIdx.Furi
                             SumRec.SUR += MeiSur
                             SumRec.JUR += MeiJur
                             SumRec2.SUR += MeiSur
                             SumRec2.JUR += MeiJur
-                        Case enmSyoriKbn.Zaiko_Sei
+                        Case SyoriKbnIdx.NyuSyukko
                             If PI_CalcKbn = 1 Then
                                 SumRec.SUR -= MeiSur
                                 SumRec.JUR -= MeiJur
@@ -297,7 +297,7 @@ Partial Public Class InventoryEntryForm
                                 SumRec2.JUR += MeiJur
                             End If
 
-                        Case enmSyoriKbn.HinKasseiZumi
+                        Case SyoriKbnIdx.Nyuuko
                             SumRec.SUR += MeiSur
                             SumRec.JUR += MeiJur
                             SumRec2.SUR += MeiSur
@@ -404,7 +404,7 @@ Partial Public Class InventoryEntryForm
                     rowSyoriKbn = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(23).Dan, .Fld(23).Retu)
 
                     '元倉庫コード
-                    If cboSyoriKbn.SelectedIndex = enmSyoriKbn.SoukoIdo Then
+                    If cboSyoriKbn.SelectedIndex = SyoriKbnIdx.Furi Then
                         ' Only transfer rows carry their own source warehouse. In other modes
                         ' every row counts as the requested warehouse, so only the cancel flag and
                         ' item code filter rows.
@@ -426,7 +426,7 @@ Partial Public Class InventoryEntryForm
                         ' "712" rows subtract and all other rows add. A 712 row of 5 plus another
                         ' row of 3 gives -2, which the caller adds to the accumulation, so stock
                         ' falls by 2.
-                        If cboSyoriKbn.SelectedIndex = enmSyoriKbn.SoukoIdo AndAlso
+                        If cboSyoriKbn.SelectedIndex = SyoriKbnIdx.Furi AndAlso
                            rowSyoriKbn = "712" Then '出庫（ＬＴへ）
 
                             MeiSur -= SpdComm.GetCellValue_Decimal(spd1_Main, intRow + .Fld(14).Dan, .Fld(14).Retu)
@@ -520,7 +520,7 @@ Partial Public Class InventoryEntryForm
                     rowSyoriKbn = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(23).Dan, .Fld(23).Retu)
 
                     '元倉庫コード
-                    If cboSyoriKbn.SelectedIndex = enmSyoriKbn.SoukoIdo Then
+                    If cboSyoriKbn.SelectedIndex = SyoriKbnIdx.Furi Then
                         rowSoukoCd = SpdComm.GetCellValue_String(spd1_Main, intRow + .Fld(5).Dan, .Fld(5).Retu)
                     Else
                         rowSoukoCd = PI_SoukoCd
@@ -538,7 +538,7 @@ Partial Public Class InventoryEntryForm
                        (rowHinCd = PI_HinCd) AndAlso
                        (rowLotRen = PI_LotRen) Then
 
-                        If cboSyoriKbn.SelectedIndex = enmSyoriKbn.SoukoIdo AndAlso
+                        If cboSyoriKbn.SelectedIndex = SyoriKbnIdx.Furi AndAlso
                            rowSyoriKbn = "712" Then '出庫（ＬＴへ）
 
                             MeiSur -= SpdComm.GetCellValue_Decimal(spd1_Main, intRow + .Fld(14).Dan, .Fld(14).Retu)

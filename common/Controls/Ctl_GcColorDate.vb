@@ -74,7 +74,9 @@ Public Class Ctl_GcColorDate
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Overrides Property Text As String
         Get
-            If Not Me.Value.HasValue Then Return ""
+            ' No date: the base text ("" unless the box is being typed in, or its shown text while that is
+            ' replaced, which Mono's TextBox compares a new text with; "" here would keep a cleared date shown)
+            If Not Me.Value.HasValue Then Return MyBase.Text
             Return Me.Value.Value.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
         End Get
         Set(value As String)

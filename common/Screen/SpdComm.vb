@@ -143,7 +143,7 @@ Partial Public Module SpdComm
         Dim d As Date
         Dim v As Object = Nothing
         If ToDate(PI_Value, d) Then v = d
-        Dim newStr As String = If(v Is Nothing, "", d.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture))
+        Dim newStr As String = If(v Is Nothing, "", d.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture))
         PO_IsChanged = (GetCellValue_Date(PI_Sheet, PI_Row, PI_Col) <> newStr)
         PI_Sheet.Cells(PI_Row, PI_Col).Value = v
     End Sub
@@ -181,7 +181,7 @@ Partial Public Module SpdComm
         Return ToDecimal(v) <> 0
     End Function
 
-    ''' <summary>日付を yyyy/MM/dd で読む（空・日付でないものは ""）</summary>
+    ''' <summary>日付を yyyyMMdd で読む（空・日付でないものは ""）。伝票の日付項目・txt*Ymd.Text と同じ 8 桁で比べ・保存する</summary>
     Public Function GetCellValue_Date(ByVal PI_Sheet As SheetView, ByVal PI_Row As Integer, ByVal PI_Col As Integer) As String
         Dim v As Object = PI_Sheet.Cells(PI_Row, PI_Col).Value
         If IsEmptyValue(v) Then Return ""
@@ -191,7 +191,7 @@ Partial Public Module SpdComm
         ElseIf Not ToDate(v.ToString, d) Then
             Return ""
         End If
-        Return d.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
+        Return d.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
     End Function
 
     Private Function IsEmptyValue(ByVal v As Object) As Boolean

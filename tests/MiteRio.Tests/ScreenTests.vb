@@ -23,7 +23,7 @@ Public Class ScreenTests
 
         SpdComm.SetCellValue_Date(sh, 0, 0, "20240131", changed)
         Assert.True(changed)
-        Assert.Equal("2024/01/31", SpdComm.GetCellValue_Date(sh, 0, 0))
+        Assert.Equal("20240131", SpdComm.GetCellValue_Date(sh, 0, 0))
         SpdComm.SetCellValue_Date(sh, 0, 0, "2024/01/31", changed)
         Assert.False(changed)
 

@@ -1,0 +1,213 @@
+﻿Option Explicit On
+
+Imports System.ComponentModel
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 104 見積入力（D01）：新規の見積を更新（F5）で見積ヘッダ（D01_MIT_HD）と明細（D02_MIT_BD）に書くこと。
+''' 画面は Main と同じく New FRM_D01_001 で作って表示し、得意先を入れて Enter（新規入力へ）、担当者を入れ、
+''' 1行目の商品コード・見積数量・見積単価を画面のエディタから入れて F5 の処理を呼ぶ（表示が要る：xvfb-run）。
+''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。会社 0001・担当者 9999 で、
+''' 得意先・商品はコード ZT01 で始まる行を作り、その得意先の見積とともに後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class D01Tests
+    Implements IDisposable
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_TOK As String = "ZT01C"
+    Private Const C_HIN As String = "ZT01H"
+    Private ReadOnly m_dir As String
+    Private ReadOnly m_saved As Object()
+
+    Public Sub New()
+        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
+                                FK01.gstrMyPgIniFullPath}
+        m_dir = Path.Combine(Path.GetTempPath(), "D01Tests_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(m_dir)
+        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
+        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
+        File.WriteAllText(udl, "[oledb]" & vbCrLf &
+                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
+                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
+                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
+        FK01.gcnnMain = New Com01
+        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
+        FK01.gcnnMain.m_logDir = m_dir
+        FK01.gstrKaiCd = C_KAI
+        FK01.gstrInpMan = "9999"
+        FK01.gstrTanmatu = "ZT01"
+        FK01.gstrTanmatuName = "ZTPC1"
+        FK01.gstrPgID = "D01"
+        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_D01.ini")
+        'FK01_Initialize と同じく会社・担当者・このプログラムの権限を読む
+        Dim args As Object() = {""}
+        Assert.Equal(0, CInt(GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)))
+        Cleanup()
+    End Sub
+
+    Private m_addedDenku As Boolean = False
+
+    Private Sub Cleanup()
+        Const C_MDATA As String = "(SELECT MDATA_NO FROM D01_MIT_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT01%')"
+        For Each tbl As String In New String() {"D02_MIT_BD", "DR02_MIT_BD_LOG", "DR01_MIT_HD_LOG", "D01_MIT_HD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND MDATA_NO IN " & C_MDATA, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT01%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT01%'", 0, New SqlParameter("@kai", C_KAI))
+        If m_addedDenku Then
+            FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = @kai AND DENKU_CD = 'C10'", 0, New SqlParameter("@kai", C_KAI))
+            m_addedDenku = False
+        End If
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+        FK01.gcnnMain.Dispose()
+        FK01.gcnnMain = CType(m_saved(0), Com01)
+        FK01.gstrKaiCd = CStr(m_saved(1))
+        FK01.gstrInpMan = CStr(m_saved(2))
+        FK01.gstrTanmatu = CStr(m_saved(3))
+        FK01.gstrTanmatuName = CStr(m_saved(4))
+        FK01.gstrPgID = CStr(m_saved(5))
+        FK01.gstrMyPgIniFullPath = CStr(m_saved(6))
+        Try
+            Directory.Delete(m_dir, True)
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>請求先を兼ねる得意先（円・掛）と商品（数量単価 P、原単価 600、課税売上 A2、倉庫 0001）を1件ずつ。明細の既定の伝区 C10 が無ければそれも</summary>
+    Private Sub AddMasters()
+        Dim ds As New DataSet
+        If FK01.gcnnMain.ExecuteAdapter("SELECT DENKU_CD FROM C06_DENKU WHERE KAISYA_CD = @kai AND DENKU_CD = 'C10'", ds, "DK",
+                                        New SqlParameter("@kai", C_KAI)) <> 0 Then
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+                "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DEN_BNR_CD, DENKU_NM, DENKU_RM, ZEIDEN_FL, TANKA_UPD_FL, GYOMU_FL, GENKAKE_FL," &
+                " SUR_FUGO, TANKA_FUGO, KNG_FUGO, BNR_FUGO, URIK_FUGO, KAIK_FUGO, MUKE_FUGO, MHAR_FUGO, ZAIK_FUGO, SIWAKE_FL, UTIWAKE_FL," &
+                " SIYO_KBN, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, 'C10', 'C', @nm, @nm, 0, 0, 1, 1, 1, 1, 1, 1, 1, 0, 0, 0, 0, 0, 0," &
+                " 1, 0, '9999', GETDATE(), GETDATE())",
+                0, New SqlParameter("@kai", C_KAI), New SqlParameter("@nm", "見積C10"))))
+            m_addedDenku = True
+        End If
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIME_YMD1, SIYO_KBN, GENKAKE_FL, SEK_PRN_FL," &
+            " SEIQ_SIM_YMD, TUKA_CD, TOKSK_SYUBETU, JIDO_KOZA_SYU, KAKUTEI_TIME, SIME_TIME, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @nm, @nm, 99, 1, 1, 1, '20261099', 'JPY', 0, 0, '2026/01/01 00:00', '2026/01/01 00:00', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK), New SqlParameter("@nm", "見積テスト得意先"))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, TANI_NM, JUR_TANI_NM, TANKA_FL, G_TANKA_FL, ZAI_TANKA_FL, KAZEI_URICD," &
+            " KAZEI_SIRCD, SOUKO_CD, SIYO_KBN, HGEN_TNK_NUKI, HIRI_SUR, TUKA_CD, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @nm, @nm, '個', 'kg', 'P', 'P', 'P', 'A2', 'Q2', '0001', 1, 600, 1, 'JPY', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "見積テスト商品"))))
+    End Sub
+
+    ''' <summary>画面のコントロール（デザイナの WithEvents メンバー）</summary>
+    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
+        Return CType(PI_Form.GetType().GetProperty(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Form), T)
+    End Function
+
+    ''' <summary>画面の処理（キー・F キーの処理など）を呼ぶ</summary>
+    Private Shared Sub Invoke(ByVal PI_Form As Form, ByVal PI_Name As String, ByVal ParamArray PI_Args() As Object)
+        PI_Form.GetType().GetMethod(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Form, If(PI_Args.Length = 0, Nothing, PI_Args))
+    End Sub
+
+    ''' <summary>1明細目の項目 PI_Fld のセルでエディタを開き、値を入れてセルへ反映する（画面で入力して Enter と同じ処理）</summary>
+    Private Shared Sub EnterCell(ByVal PI_Form As Form, ByVal PI_Fld As Integer, ByVal PI_Value As Object)
+        Dim info As SpdComm2.gtypSpdInfo = CType(PI_Form.GetType().GetField("m_SpdInfo", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Form), SpdComm2.gtypSpdInfo)
+        Invoke(PI_Form, "ShowEditor", info.Fld(PI_Fld).Dan, info.Fld(PI_Fld).Retu, False, False)
+        Dim ed As Control = CType(PI_Form.GetType().GetField("m_curEditor", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Form), Control)
+        If TypeOf ed Is Ctl_GcColorNum Then
+            DirectCast(ed, Ctl_GcColorNum).Value = CDec(PI_Value)
+            DirectCast(ed, Ctl_GcColorNum).Modified = True
+        Else
+            DirectCast(ed, Ctl_GcColorText).Text = CStr(PI_Value)
+            DirectCast(ed, Ctl_GcColorText).Modified = True
+        End If
+        Invoke(PI_Form, "CellUpdateFromEditor", New Object() {Nothing})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' PI_Action を実行して更新の非同期処理が終わるまで、開いたメッセージボックスの文言を集めて閉じる
+    ''' </summary>
+    Private Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If frm Is PI_Main OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                            If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
+                        Next
+                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                    Next
+                End Sub
+            t.Start()
+            PI_Action()
+            Dim bw = CType(PI_Main.GetType().GetProperty("bgwKousin", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Main), BackgroundWorker)
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Do
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+                Application.DoEvents()
+            Loop While (bw.IsBusy OrElse Not PI_Main.Enabled OrElse texts.Count = 0) AndAlso sw.Elapsed.TotalSeconds < 30
+        End Using
+        Return texts
+    End Function
+
+    <Fact>
+    Public Sub F5_NewQuotation_WritesHeaderAndDetail()
+        AddMasters()
+        Dim msgs As List(Of String)
+        Using f As New FRM_D01_001()
+            f.Show()
+            Application.DoEvents()
+            '得意先を入れて Enter：新規入力（明細の初期行）へ
+            Dim tok As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTokskCd")
+            tok.Text = C_TOK
+            tok.Modified = True
+            Invoke(f, "txtTokskCd_KeyDown", tok, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+            tan.Text = "9999"
+            tan.Modified = True
+            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            '1明細目：商品コード（項目4 HIN_CD）・見積数量（項目11 SUR）・見積単価（項目19 TANKA）
+            EnterCell(f, 4, C_HIN)
+            EnterCell(f, 11, 5D)
+            EnterCell(f, 19, 1000D)
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.MIT_NO, H.TAN_CD, H.TOTAL_KIN, H.LINE_CNT, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
+                                     " FROM D01_MIT_HD H INNER JOIN D02_MIT_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.MDATA_NO = H.MDATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd", ds, "D01",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Dim rows As DataRowCollection = ds.Tables("D01").Rows
+        Assert.Equal(1, rows.Count)
+        Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
+        Assert.Equal(5000D, CDec(rows(0)("TOTAL_KIN")))
+        Assert.Equal(1, CInt(rows(0)("LINE_CNT")))
+        Assert.Equal("C10", rows(0)("DENKU_CD").ToString.Trim)
+        Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
+        Assert.Equal(5D, CDec(rows(0)("SUR")))
+        Assert.Equal(1000D, CDec(rows(0)("TANKA")))
+        Assert.Equal(5000D, CDec(rows(0)("KIN")))
+        Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
+        Assert.Contains("見積No[" & rows(0)("MIT_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+End Class

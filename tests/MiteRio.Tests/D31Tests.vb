@@ -1,0 +1,187 @@
+Option Explicit On
+
+Imports System.ComponentModel
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 108 仕入入力（D31）：新規の仕入伝票を更新（F5）で仕入ヘッダ（D31_SIR_HD）と明細（D32_SIR_BD）に書くこと。
+''' 画面は Main と同じく New FRM_D31_001 で作って表示し、仕入先を入れて Enter（明細入力へ）、担当者を入れ、
+''' 1行目（伝区 110）に商品・数量・単価を入れて（画面の入力後処理を呼ぶ）F5 の処理を呼ぶ（表示が要る：xvfb-run）。
+''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。会社 0001・担当者 9999 で、
+''' 仕入先・商品はコード ZT31 で始まる行を作り、その仕入先の仕入伝票（と受払の行）とともに後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class D31Tests
+    Implements IDisposable
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_SIR As String = "ZT31A"
+    Private Const C_HIN As String = "ZT31H"
+    Private ReadOnly m_dir As String
+    Private ReadOnly m_saved As Object()
+
+    Public Sub New()
+        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
+                                FK01.gstrMyPgIniFullPath}
+        m_dir = Path.Combine(Path.GetTempPath(), "D31Tests_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(m_dir)
+        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
+        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
+        File.WriteAllText(udl, "[oledb]" & vbCrLf &
+                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
+                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
+                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
+        FK01.gcnnMain = New Com01
+        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
+        FK01.gcnnMain.m_logDir = m_dir
+        FK01.gstrKaiCd = C_KAI
+        FK01.gstrInpMan = "9999"
+        FK01.gstrTanmatu = "ZT01"
+        FK01.gstrTanmatuName = "ZTPC1"
+        FK01.gstrPgID = "D31"
+        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_D31.ini")
+        'FK01_Initialize と同じく会社・担当者・このプログラムの権限を読む
+        Dim args As Object() = {""}
+        Assert.Equal(0, CInt(GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)))
+        Cleanup()
+    End Sub
+
+    Private Sub Cleanup()
+        Const C_MINE As String = "(SELECT DATA_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT31%')"
+        For Each tbl As String In New String() {"R21_SIRSHA", "R22_SIHA", "R24_SIRSHAMAE", "R31_SOUKO_HIN", "R33_LOT"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DEN_BNR_CD = '1' AND DATA_NO IN " & C_MINE, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each tbl As String In New String() {"R23_KESAI_YOTEI", "DR32_SIR_BD_LOG", "DR31_SIR_HD_LOG", "D32_SIR_BD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_MINE, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT31%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT31%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT31%'", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+        FK01.gcnnMain.Dispose()
+        FK01.gcnnMain = CType(m_saved(0), Com01)
+        FK01.gstrKaiCd = CStr(m_saved(1))
+        FK01.gstrInpMan = CStr(m_saved(2))
+        FK01.gstrTanmatu = CStr(m_saved(3))
+        FK01.gstrTanmatuName = CStr(m_saved(4))
+        FK01.gstrPgID = CStr(m_saved(5))
+        FK01.gstrMyPgIniFullPath = CStr(m_saved(6))
+        Try
+            Directory.Delete(m_dir, True)
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>仕入先（掛・月末締・円・請求時外税）と商品（仕入課税 Q2）を1件ずつ</summary>
+    Private Shared Sub AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, SIME_YMD1, OYA_FL, GENKAKE_FL, TAX_PROC_FL, TUKA_CD, SIRSK_SYUBETU, SHA_FL, FB_TESURYO, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @nm, @nm, 1, 99, 1, 1, 0, 'JPY', '0', '0', '0', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR), New SqlParameter("@nm", "仕入テスト仕入先"))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KAZEI_SIRCD, KAZEI_URICD, HIRI_SUR, SIYO_KBN, TANI_NM, JUR_TANI_NM, G_TANKA_FL, TUKA_CD, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @nm, @nm, 'Q2', 'A2', 1, 1, '個', 'kg', 'P', 'JPY', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "仕入テスト商品"))))
+    End Sub
+
+    ''' <summary>画面のコントロール（デザイナの WithEvents メンバー）</summary>
+    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
+        Return CType(PI_Form.GetType().GetProperty(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Form), T)
+    End Function
+
+    ''' <summary>画面の処理（キー・F キーの処理、明細の入力後処理など）を呼ぶ</summary>
+    Private Shared Sub Invoke(ByVal PI_Form As Form, ByVal PI_Name As String, ByVal ParamArray PI_Args() As Object)
+        PI_Form.GetType().GetMethod(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Form, If(PI_Args.Length = 0, Nothing, PI_Args))
+    End Sub
+
+    ''' <summary>
+    ''' PI_Action を実行して更新の非同期処理が終わるまで、開いたメッセージボックスの文言を集めて閉じる
+    ''' </summary>
+    Private Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If frm Is PI_Main OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                            If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
+                        Next
+                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                    Next
+                End Sub
+            t.Start()
+            PI_Action()
+            Dim bw = CType(PI_Main.GetType().GetProperty("bgwKousin", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Main), BackgroundWorker)
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Do
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+                Application.DoEvents()
+            Loop While (bw.IsBusy OrElse Not PI_Main.Enabled OrElse texts.Count = 0) AndAlso sw.Elapsed.TotalSeconds < 30
+        End Using
+        Return texts
+    End Function
+
+    <Fact>
+    Public Sub F5_NewPurchase_WritesHeaderAndDetail()
+        AddMasters()
+        Dim msgs As List(Of String)
+        Using f As New FRM_D31_001()
+            f.Show()
+            Application.DoEvents()
+            '仕入先を入れて Enter：明細入力へ
+            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+            sir.Text = C_SIR
+            sir.Modified = True
+            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+            tan.Text = "9999"
+            tan.Modified = True
+            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            '1件目の明細（2段）：商品コード（上段3列）、数量（下段10列）、単価（下段13列）。入力後の処理は明細エディタと同じもの
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spd1").ActiveSheet
+            Assert.Equal("仕入110", sh.Cells(0, 2).Text.Trim)   '伝区（初期値 110）
+            sh.Cells(0, 3).Value = C_HIN
+            Assert.Equal(0, FK02.FK02_Search_Hin(C_HIN, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0))
+            Invoke(f, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True)
+            sh.Cells(1, 10).Value = 10D
+            Invoke(f, "SpdInput_On_Sur", 0, True)
+            sh.Cells(1, 13).Value = 500D
+            Invoke(f, "SpdInput_On_Tanka", 0, True)
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.TAN_CD, H.TOTAL_KIN, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.KAZEI_CD FROM D31_SIR_HD H" &
+                                     " INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd", ds, "D31",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Dim rows As DataRowCollection = ds.Tables("D31").Rows
+        Assert.Equal(1, rows.Count)
+        Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
+        Assert.Equal(5000D, CDec(rows(0)("TOTAL_KIN")))
+        Assert.Equal("110", rows(0)("DENKU_CD").ToString.Trim)
+        Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
+        Assert.Equal(10D, CDec(rows(0)("SUR")))
+        Assert.Equal(500D, CDec(rows(0)("TANKA")))
+        Assert.Equal(5000D, CDec(rows(0)("KIN")))
+        Assert.Equal("Q2", rows(0)("KAZEI_CD").ToString.Trim)
+        Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
+    End Sub
+
+End Class

@@ -1,0 +1,190 @@
+Option Explicit On
+
+Imports System.ComponentModel
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Reflection
+Imports System.Text
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 110 入出庫入力（D41）：新規の入庫伝票を更新（F5）で入出庫ヘッダ（D41_NYUSYU_HD）と明細（D42_NYUSYU_BD）に書くこと。
+''' 画面は Main と同じく New InventoryEntryForm で作って表示し（新規・処理区分＝入庫処理）、入庫倉庫を入れて Enter（明細入力へ）、
+''' 1行目に商品コードと数量を入れて F5 の処理を呼ぶ（表示が要る：xvfb-run）。
+''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。会社 0001・担当者 9999 で、
+''' 倉庫 ZS41・商品 ZH41 を作り、その倉庫の入出庫伝票とともに後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class D41Tests
+    Implements IDisposable
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_SOUKO As String = "ZS41"
+    Private Const C_HIN As String = "ZH41"
+    Private ReadOnly m_dir As String
+    Private ReadOnly m_saved As Object()
+
+    Public Sub New()
+        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
+                                FK01.gstrMyPgIniFullPath}
+        m_dir = Path.Combine(Path.GetTempPath(), "D41Tests_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(m_dir)
+        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
+        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
+        File.WriteAllText(udl, "[oledb]" & vbCrLf &
+                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
+                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
+                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
+        FK01.gcnnMain = New Com01
+        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
+        FK01.gcnnMain.m_logDir = m_dir
+        FK01.gstrKaiCd = C_KAI
+        FK01.gstrInpMan = "9999"
+        FK01.gstrTanmatu = "ZT01"
+        FK01.gstrTanmatuName = "ZTPC1"
+        FK01.gstrPgID = "D41"
+        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_D41.ini")
+        'FK01_Initialize と同じく会社・担当者・このプログラムの権限を読む
+        Dim args As Object() = {""}
+        Assert.Equal(0, CInt(GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)))
+        Cleanup()
+    End Sub
+
+    Private Sub Cleanup()
+        Const C_DATA As String = "(SELECT DATA_NO FROM D41_NYUSYU_HD WHERE KAISYA_CD = @kai AND NYUSOUKO_CD = @souko)"
+        For Each sql As String In New String() {
+                "DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @kai AND SOUKO_CD = @souko",
+                "DELETE FROM DR42_NYUSYU_BD_LOG WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_DATA,
+                "DELETE FROM DR41_NYUSYU_HD_LOG WHERE KAISYA_CD = @kai AND NYUSOUKO_CD = @souko",
+                "DELETE FROM D42_NYUSYU_BD WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_DATA,
+                "DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = @kai AND NYUSOUKO_CD = @souko",
+                "DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD = @hin",
+                "DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD = @souko"}
+            FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO), New SqlParameter("@hin", C_HIN))
+        Next
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Cleanup()
+        FK01.gcnnMain.Dispose()
+        FK01.gcnnMain = CType(m_saved(0), Com01)
+        FK01.gstrKaiCd = CStr(m_saved(1))
+        FK01.gstrInpMan = CStr(m_saved(2))
+        FK01.gstrTanmatu = CStr(m_saved(3))
+        FK01.gstrTanmatuName = CStr(m_saved(4))
+        FK01.gstrPgID = CStr(m_saved(5))
+        FK01.gstrMyPgIniFullPath = CStr(m_saved(6))
+        Try
+            Directory.Delete(m_dir, True)
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>倉庫1件と在庫管理する商品1件（標準原価 100、単位 個）</summary>
+    Private Shared Sub AddMasters()
+        Dim kai As New SqlParameter("@kai", C_KAI)
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SIYO_KBN, TRK_YMD, MNT_YMD) VALUES (@kai, @cd, @nm, @nm, 1, GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SOUKO), New SqlParameter("@nm", "入出庫テスト倉庫"))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, LOT_FL, GENKA_HOU, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @nm, @nm, 1, 0, 0, 1, @tani, 100, GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "入出庫テスト商品"), New SqlParameter("@tani", "個"))))
+    End Sub
+
+    ''' <summary>電区 711（入庫）の数量符号</summary>
+    Private Shared Function SurFugo711() As Decimal
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT SUR_FUGO FROM C06_DENKU WHERE KAISYA_CD = @kai AND DENKU_CD = '711'", ds, "C06", New SqlParameter("@kai", C_KAI))
+        Return CDec(ds.Tables("C06").Rows(0)("SUR_FUGO"))
+    End Function
+
+    ''' <summary>画面のメンバー（デザイナの WithEvents メンバーやフィールド）</summary>
+    Private Shared Function Member(Of T)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
+        Dim pi As PropertyInfo = PI_Form.GetType().GetProperty(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        If pi IsNot Nothing Then Return CType(pi.GetValue(PI_Form), T)
+        Return CType(PI_Form.GetType().GetField(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Form), T)
+    End Function
+
+    ''' <summary>画面の処理（キー・F キー・明細入力の処理など）を呼ぶ</summary>
+    Private Shared Sub Invoke(ByVal PI_Form As Form, ByVal PI_Name As String, ByVal ParamArray PI_Args() As Object)
+        PI_Form.GetType().GetMethod(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Form, If(PI_Args.Length = 0, Nothing, PI_Args))
+    End Sub
+
+    ''' <summary>
+    ''' PI_Action を実行して更新の非同期処理が終わるまで、開いたメッセージボックスの文言を集めて閉じる
+    ''' </summary>
+    Private Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If frm Is PI_Main OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                            If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
+                        Next
+                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                    Next
+                End Sub
+            t.Start()
+            PI_Action()
+            Dim bw As BackgroundWorker = Member(Of BackgroundWorker)(PI_Main, "bgwKousin")
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            Do
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+                Application.DoEvents()
+            Loop While (bw.IsBusy OrElse Not PI_Main.Enabled OrElse texts.Count = 0) AndAlso sw.Elapsed.TotalSeconds < 30
+        End Using
+        Return texts
+    End Function
+
+    <Fact>
+    Public Sub F5_NewReceiptSlip_WritesHeaderAndDetail()
+        AddMasters()
+        Dim msgs As List(Of String)
+        Using f As New InventoryEntryForm()
+            f.Show()
+            Application.DoEvents()
+            '新規の処理区分は入庫処理（711）
+            Assert.Equal("711", CStr(Member(Of Ctl_GcColorCombo)(f, "cboSyoriKbn").SelectedItem.Tag))
+            '入庫倉庫を入れて Enter：明細入力へ
+            Dim souko As Ctl_GcColorText = Member(Of Ctl_GcColorText)(f, "txtNyuSoukoCd")
+            souko.Text = C_SOUKO
+            souko.Modified = True
+            Invoke(f, "txtNyuSoukoCd_KeyDown", souko, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            '1行目（2段）：商品コードを入れたときの処理、数量を入れたときの処理
+            Dim sh As SheetView = Member(Of SheetView)(f, "spd1_Main")
+            Assert.Equal(0, FK02.FK02_Search_Hin(C_HIN, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0))
+            sh.Cells(0, 2).Text = C_HIN
+            Invoke(f, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True)
+            '数量は電区 711 の数量符号（C06_DENKU.SUR_FUGO）付きで入る（画面の数量エディタと同じ）
+            sh.Cells(1, 9).Value = 5D * SurFugo711()
+            Invoke(f, "SpdInput_On_Sur", 0, True)
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        '登録した伝票No の知らせのみ
+        Assert.Single(msgs.Where(Function(m) m IsNot Nothing AndAlso m.StartsWith("登録した伝票No")))
+        Dim ds As New DataSet
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(
+            "SELECT H.DENKU_CD, H.IN_YMD, B.HIN_CD, B.SUR, B.TANKA, B.KIN FROM D41_NYUSYU_HD AS H" &
+            " INNER JOIN D42_NYUSYU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+            " WHERE H.KAISYA_CD = @kai AND H.NYUSOUKO_CD = @souko", ds, "D41", New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO)))
+        Dim rows As DataRowCollection = ds.Tables("D41").Rows
+        Assert.Equal(1, rows.Count)
+        Assert.Equal("711", rows(0)("DENKU_CD").ToString.Trim)
+        Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
+        Assert.Equal(100D, CDec(rows(0)("TANKA")))
+        Assert.Equal(5D * SurFugo711(), CDec(rows(0)("SUR")))
+        Assert.Equal(500D * SurFugo711(), CDec(rows(0)("KIN")))
+    End Sub
+
+End Class
