@@ -264,13 +264,13 @@ Public Class FRM_LS11_002
                 Select Case .Jogai
                     ' Sir_Pay_Zan_Zero belongs to the radio named Sir_Syk_Zan_Zero. Any other
                     ' Jogai value selects "all".
-                    Case enmFk26Jogai.Sir_Pay_Zan_Zero
+                    Case MDL_FK26_SIHA.enmFk26Jogai.Sir_Pay_Zan_Zero
                         Me.radJogai_Sir_Syk_Zan_Zero.Checked = True
-                    Case enmFk26Jogai.Sir_Zan_Zero
+                    Case MDL_FK26_SIHA.enmFk26Jogai.Sir_Zan_Zero
                         Me.radJogai_Sir_Zan_Zero.Checked = True
-                    Case enmFk26Jogai.Sir_Zero
+                    Case MDL_FK26_SIHA.enmFk26Jogai.Sir_Zero
                         Me.radJogai_Sir_Zero.Checked = True
-                    Case enmFk26Jogai.Zan_Zero
+                    Case MDL_FK26_SIHA.enmFk26Jogai.Zan_Zero
                         Me.radJogai_Zan_Zero.Checked = True
                     Case Else
                         Me.radJogai_None.Checked = True
@@ -314,15 +314,15 @@ Public Class FRM_LS11_002
                 '除外項目
                 Select Case True
                     Case Me.radJogai_Sir_Syk_Zan_Zero.Checked
-                        .Jogai = enmFk26Jogai.Sir_Pay_Zan_Zero
+                        .Jogai = MDL_FK26_SIHA.enmFk26Jogai.Sir_Pay_Zan_Zero
                     Case Me.radJogai_Sir_Zan_Zero.Checked
-                        .Jogai = enmFk26Jogai.Sir_Zan_Zero
+                        .Jogai = MDL_FK26_SIHA.enmFk26Jogai.Sir_Zan_Zero
                     Case Me.radJogai_Sir_Zero.Checked
-                        .Jogai = enmFk26Jogai.Sir_Zero
+                        .Jogai = MDL_FK26_SIHA.enmFk26Jogai.Sir_Zero
                     Case Me.radJogai_Zan_Zero.Checked
-                        .Jogai = enmFk26Jogai.Zan_Zero
+                        .Jogai = MDL_FK26_SIHA.enmFk26Jogai.Zan_Zero
                     Case Else
-                        .Jogai = enmFk26Jogai.None
+                        .Jogai = MDL_FK26_SIHA.enmFk26Jogai.None
                 End Select
 
             End With

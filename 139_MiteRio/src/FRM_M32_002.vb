@@ -576,7 +576,7 @@ Public Class FRM_M32_002
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
 
         Dim WkMsg As String = ""                        'エラーメッセージ編集
-        Dim obj_FRM_FK09_001 As FRM_FK09_001 = Nothing
+        Dim obj_FRM_FK09_001 As MasterOutputForm = Nothing
         Dim iPosi As Integer = 0
 
         Try
@@ -599,10 +599,10 @@ Public Class FRM_M32_002
 
             If (CType(sender, Control)).Name = "btnExcel" Then
                 '出力ファイル確認ダイアログ表示
-                obj_FRM_FK09_001 = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "得意先")
+                obj_FRM_FK09_001 = New MasterOutputForm(MstDef.defMstOutListType.Excel, "得意先")
             Else
                 '出力ファイル確認ダイアログ表示
-                obj_FRM_FK09_001 = New FRM_FK09_001(MstDef.defMstOutListType.Text, "得意先")
+                obj_FRM_FK09_001 = New MasterOutputForm(MstDef.defMstOutListType.Text, "得意先")
             End If
 
             '出力列の初期生成を行う
@@ -640,7 +640,7 @@ Public Class FRM_M32_002
             Else
                 'テキストファイル生成----
                 FK01.FK01_WriteOpeLog("テキスト", "得意先コード: " & txtCd1.Text & " ～ : " & txtCd2.Text)
-                iPosi = MakeTxt(obj_FRM_FK09_001.m_SelCol, obj_FRM_FK09_001.m_FileName, obj_FRM_FK09_001.m_ColTitle, obj_FRM_FK09_001.m_Kugiri, obj_FRM_FK09_001.m_Kakomi, WkMsg)
+                iPosi = MakeTxt(obj_FRM_FK09_001.m_SelCol, obj_FRM_FK09_001.m_FileName, obj_FRM_FK09_001.m_ColTitle, obj_FRM_FK09_001.Delimiter, obj_FRM_FK09_001.m_Kakomi, WkMsg)
                 If iPosi < 0 Then
                     Exit Sub
                 End If

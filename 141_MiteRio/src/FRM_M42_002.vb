@@ -497,7 +497,7 @@ Public Class FRM_M42_002
     'Export Excel
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
         Dim strMsg As String = ""
-        Dim objForm As FRM_FK09_001 = Nothing
+        Dim objForm As MasterOutputForm = Nothing
 
         Try
 
@@ -509,9 +509,9 @@ Public Class FRM_M42_002
             ' Both export buttons share this handler and are told apart by control Name. Renaming
             ' btnExcel would send its clicks down the text path.
             If CType(sender, Control).Name = "btnExcel" Then
-                objForm = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "仕入先")
+                objForm = New MasterOutputForm(MstDef.defMstOutListType.Excel, "仕入先")
             Else
-                objForm = New FRM_FK09_001(MstDef.defMstOutListType.Text, "仕入先")
+                objForm = New MasterOutputForm(MstDef.defMstOutListType.Text, "仕入先")
             End If
 
             ' The column list is rebuilt on every click, so option flags changed since the last
@@ -542,7 +542,7 @@ Public Class FRM_M42_002
                 End If
             Else
                 FK01.FK01_WriteOpeLog("テキスト", "仕入先コード: " & txtCd1.Text & " ～ " & txtCd2.Text)
-                If MakeTxt(objForm.m_SelCol, objForm.m_FileName, objForm.m_ColTitle, objForm.m_Kugiri, objForm.m_Kakomi, strMsg) < 0 Then
+                If MakeTxt(objForm.m_SelCol, objForm.m_FileName, objForm.m_ColTitle, objForm.Delimiter, objForm.m_Kakomi, strMsg) < 0 Then
                     Exit Sub
                 End If
                 MessageBox.Show("出力しました", "仕入先登録", MessageBoxButtons.OK)

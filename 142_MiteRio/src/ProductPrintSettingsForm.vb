@@ -489,7 +489,7 @@ Public Class ProductPrintSettingsForm
     '**********************************************************************************
     Private Sub btnExcel_Click(sender As Object, e As EventArgs) Handles btnExcel.Click, btnText.Click
         Dim strMsg As String = ""
-        Dim fExcelForm As FRM_FK09_001 = Nothing
+        Dim fExcelForm As MasterOutputForm = Nothing
 
         Try
             ' Both exports, Excel and text, stop here when the .xlsm template is missing.
@@ -501,9 +501,9 @@ Public Class ProductPrintSettingsForm
             ' Both buttons share this handler and are told apart by Control.Name. Renaming
             ' btnExcel in the designer would turn the Excel button into a text export.
             If CType(sender, Control).Name = "btnExcel" Then
-                fExcelForm = New FRM_FK09_001(MstDef.defMstOutListType.Excel, "商品")
+                fExcelForm = New MasterOutputForm(MstDef.defMstOutListType.Excel, "商品")
             Else
-                fExcelForm = New FRM_FK09_001(MstDef.defMstOutListType.Text, "商品")
+                fExcelForm = New MasterOutputForm(MstDef.defMstOutListType.Text, "商品")
             End If
 
             '出力項目、ファイル名の選択
@@ -533,7 +533,7 @@ Public Class ProductPrintSettingsForm
                 If MakeTxt(fExcelForm.m_SelCol, _
                             fExcelForm.m_FileName, _
                             fExcelForm.m_ColTitle, _
-                            fExcelForm.m_Kugiri, _
+                            fExcelForm.Delimiter, _
                             fExcelForm.m_Kakomi, _
                             strMsg) < 0 Then Exit Sub
                 MessageBox.Show("出力しました", "商品登録", MessageBoxButtons.OK)
