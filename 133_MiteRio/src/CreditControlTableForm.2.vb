@@ -1,5 +1,6 @@
 Option Explicit On
 Option Strict On
+Imports MiteRio.LU52_Const
 
 Partial Public Class CreditControlTableForm
     Inherits FRM_COM01_001

@@ -293,7 +293,7 @@ Partial Public Class CreditControlTableForm
 
         Dim wRow As DataRow
         Dim wPrtNo As Integer = 0
-        Dim wMyIniData As BSLU52.LU52IniCls.IniData = LU52_Const.MyIniData
+        Dim wMyIniData As Hashtable = LU52_Const.MyIniData
 
         Try
             With wTable
@@ -420,7 +420,7 @@ Partial Public Class CreditControlTableForm
     ''' <returns>True=正常、False=異常</returns>
     Private Function ChkOutputInput() As Boolean
 
-        Dim wMyIniData As BSLU52.LU52IniCls.IniData = LU52_Const.MyIniData
+        Dim wMyIniData As Hashtable = LU52_Const.MyIniData
 
         Try
 

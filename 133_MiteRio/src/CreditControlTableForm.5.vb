@@ -1,4 +1,5 @@
 Imports System.Text
+Imports MiteRio.LU52_Const
 Imports common
 Imports GrapeCity.Win.Editors
 Imports VBReport.Component

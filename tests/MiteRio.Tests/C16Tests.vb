@@ -14,60 +14,21 @@ Imports Xunit
 ''' </summary>
 <Collection("FK01")>
 Public Class C16Tests
-    Implements IDisposable
+    Inherits ProgramTestBase
 
     Private Const C_KAI As String = "ZT01"
-    Private ReadOnly m_dir As String
-    Private ReadOnly m_saved As Object()
 
     Public Sub New()
-        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
-                                FK01.gstrMyTmpDirNm, FK01.gstrMyPgIniFullPath, FK01.gstrXlsDirNm}
-        m_dir = Path.Combine(Path.GetTempPath(), "C16Tests_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
-        FK01.gstrKaiCd = C_KAI
-        FK01.gstrInpMan = "9999"
-        FK01.gstrTanmatu = "ZT01"
-        FK01.gstrTanmatuName = "ZTPC1"
-        FK01.gstrPgID = "C16"
+        MyBase.New("C16", C_KAI, PI_LoadLogin:=False)
         FK01.gstrMyTmpDirNm = m_dir
-        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_C16.ini")
         'テンプレート FkHb_ListFmtMst.xlsm（setup/ から bin/ へ）
         FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(C16Tests).Assembly.Location)
-        Cleanup()
     End Sub
 
-    Private Sub Cleanup()
+    Protected Overrides Sub Cleanup()
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C15_UNYO", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
         Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Cleanup()
-        FK01.gcnnMain.Dispose()
-        FK01.gcnnMain = CType(m_saved(0), Com01)
-        FK01.gstrKaiCd = CStr(m_saved(1))
-        FK01.gstrInpMan = CStr(m_saved(2))
-        FK01.gstrTanmatu = CStr(m_saved(3))
-        FK01.gstrTanmatuName = CStr(m_saved(4))
-        FK01.gstrPgID = CStr(m_saved(5))
-        FK01.gstrMyTmpDirNm = CStr(m_saved(6))
-        FK01.gstrMyPgIniFullPath = CStr(m_saved(7))
-        FK01.gstrXlsDirNm = CStr(m_saved(8))
-        Try
-            Directory.Delete(m_dir, True)
-        Catch
-        End Try
     End Sub
 
     ''' <summary>ほかのプログラム PI_PgId の起動と終了を FK01_WriteOpeLog で書く</summary>
@@ -77,10 +38,6 @@ Public Class C16Tests
         Assert.Equal(0, FK01.FK01_WriteOpeLog("終了", ""))
         FK01.gstrPgID = "C16"
     End Sub
-
-    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
-        Return CType(PI_Form.Controls.Find(PI_Name, True)(0), T)
-    End Function
 
     ''' <summary>
     ''' PI_Action（ボタン）を実行する間、開いたダイアログを PI_Answer に渡す（メッセージループから呼ぶ）。

@@ -1,9 +1,7 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
-Imports System.IO
 Imports System.Reflection
-Imports System.Text
 Imports FarPoint.Win.Spread
 Imports Xunit
 
@@ -16,72 +14,24 @@ Imports Xunit
 ''' </summary>
 <Collection("FK01")>
 Public Class C83Tests
-    Implements IDisposable
+    Inherits ProgramTestBase
 
     Private Const C_KAI As String = "0001"
-    Private ReadOnly m_dir As String
-    Private ReadOnly m_saved As Object()
 
     Public Sub New()
-        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
-                                FK01.gstrMyPgIniFullPath}
-        m_dir = Path.Combine(Path.GetTempPath(), "C83Tests_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
-        FK01.gstrKaiCd = C_KAI
-        FK01.gstrInpMan = "9999"
-        FK01.gstrTanmatu = "ZT01"
-        FK01.gstrTanmatuName = "ZTPC1"
-        FK01.gstrPgID = "C83"
-        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_C83.ini")
-        'FK01_Initialize と同じく会社・担当者・このプログラムの権限を読む
-        Dim args As Object() = {""}
-        Assert.Equal(0, CInt(GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)))
-        Cleanup()
+        MyBase.New("C83", C_KAI)
         '売上（伝票分類 5）の仕訳対象・使用中の伝区 Z51
         Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
             "INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, DENKU_RM, GENKAKE_FL, DEN_BNR_CD, SIWAKE_FL, SIYO_KBN, CNTER) VALUES (@kai, 'Z51', 'TestZ51', 1, '5', 1, 1, 0)",
             0, New SqlParameter("@kai", C_KAI)))
     End Sub
 
-    Private Sub Cleanup()
+    Protected Overrides Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM C83_BUGYO WHERE KAISYA_CD = @kai AND DENKU_CD LIKE 'Z%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM C06_DENKU WHERE KAISYA_CD = @kai AND DENKU_CD LIKE 'Z%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Cleanup()
-        FK01.gcnnMain.Dispose()
-        FK01.gcnnMain = CType(m_saved(0), Com01)
-        FK01.gstrKaiCd = CStr(m_saved(1))
-        FK01.gstrInpMan = CStr(m_saved(2))
-        FK01.gstrTanmatu = CStr(m_saved(3))
-        FK01.gstrTanmatuName = CStr(m_saved(4))
-        FK01.gstrPgID = CStr(m_saved(5))
-        FK01.gstrMyPgIniFullPath = CStr(m_saved(6))
-        Try
-            Directory.Delete(m_dir, True)
-        Catch
-        End Try
-    End Sub
-
-    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
-        Return CType(PI_Form.Controls.Find(PI_Name, True)(0), T)
-    End Function
-
-    Private Shared Sub Invoke(ByVal PI_Form As Form, ByVal PI_Name As String, ByVal ParamArray PI_Args() As Object)
-        PI_Form.GetType().GetMethod(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Form, If(PI_Args.Length = 0, Nothing, PI_Args))
     End Sub
 
     ''' <summary>

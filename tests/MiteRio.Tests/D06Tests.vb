@@ -2,9 +2,6 @@ Option Explicit On
 
 Imports System.ComponentModel
 Imports System.Data.SqlClient
-Imports System.IO
-Imports System.Reflection
-Imports System.Text
 Imports FarPoint.Win.Spread
 Imports Xunit
 
@@ -17,41 +14,17 @@ Imports Xunit
 ''' </summary>
 <Collection("FK01")>
 Public Class D06Tests
-    Implements IDisposable
+    Inherits ProgramTestBase
 
     Private Const C_KAI As String = "0001"
     Private Const C_TOK As String = "ZT06C"
     Private Const C_HIN As String = "ZT06H"
-    Private ReadOnly m_dir As String
-    Private ReadOnly m_saved As Object()
 
     Public Sub New()
-        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
-                                FK01.gstrMyPgIniFullPath}
-        m_dir = Path.Combine(Path.GetTempPath(), "D06Tests_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
-        FK01.gstrKaiCd = C_KAI
-        FK01.gstrInpMan = "9999"
-        FK01.gstrTanmatu = "ZT01"
-        FK01.gstrTanmatuName = "ZTPC1"
-        FK01.gstrPgID = "D06"
-        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_D06.ini")
-        'FK01_Initialize と同じく会社・担当者・このプログラムの権限を読む
-        Dim args As Object() = {""}
-        Assert.Equal(0, CInt(GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)))
-        Cleanup()
+        MyBase.New("D06", C_KAI)
     End Sub
 
-    Private Sub Cleanup()
+    Protected Overrides Sub Cleanup()
         Const C_JDATA As String = "(SELECT JDATA_NO FROM D06_JYU_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT06%')"
         For Each tbl As String In New String() {"D07_JYU_BD", "DR07_JYU_BD_LOG", "DR06_JYU_HD_LOG", "D06_JYU_HD"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND JDATA_NO IN " & C_JDATA, 0, New SqlParameter("@kai", C_KAI))
@@ -61,22 +34,6 @@ Public Class D06Tests
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Cleanup()
-        FK01.gcnnMain.Dispose()
-        FK01.gcnnMain = CType(m_saved(0), Com01)
-        FK01.gstrKaiCd = CStr(m_saved(1))
-        FK01.gstrInpMan = CStr(m_saved(2))
-        FK01.gstrTanmatu = CStr(m_saved(3))
-        FK01.gstrTanmatuName = CStr(m_saved(4))
-        FK01.gstrPgID = CStr(m_saved(5))
-        FK01.gstrMyPgIniFullPath = CStr(m_saved(6))
-        Try
-            Directory.Delete(m_dir, True)
-        Catch
-        End Try
     End Sub
 
     ''' <summary>請求先を兼ねる得意先（円・掛）と商品（数量単価 P、原単価 600、課税売上 A2、倉庫 0001）を1件ずつ</summary>
@@ -92,63 +49,6 @@ Public Class D06Tests
             " VALUES (@kai, @cd, @nm, @nm, '個', 'kg', 'P', 'P', 'P', 'A2', 'Q2', '0001', 1, 600, 1, 'JPY', GETDATE(), GETDATE())",
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "受注テスト商品"))))
     End Sub
-
-    ''' <summary>画面のコントロール（デザイナの WithEvents メンバー）</summary>
-    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
-        Return CType(PI_Form.GetType().GetProperty(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Form), T)
-    End Function
-
-    ''' <summary>画面の処理（キー・F キーの処理など）を呼ぶ</summary>
-    Private Shared Sub Invoke(ByVal PI_Form As Form, ByVal PI_Name As String, ByVal ParamArray PI_Args() As Object)
-        PI_Form.GetType().GetMethod(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Form, If(PI_Args.Length = 0, Nothing, PI_Args))
-    End Sub
-
-    ''' <summary>1明細目の項目 PI_Fld のセルでエディタを開き、値を入れてセルへ反映する（画面で入力して Enter と同じ処理）</summary>
-    Private Shared Sub EnterCell(ByVal PI_Form As Form, ByVal PI_Fld As Integer, ByVal PI_Value As Object)
-        Dim info As SpdComm2.gtypSpdInfo = CType(PI_Form.GetType().GetField("m_SpdInfo", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Form), SpdComm2.gtypSpdInfo)
-        Invoke(PI_Form, "ShowEditor", info.Fld(PI_Fld).Dan, info.Fld(PI_Fld).Retu, False, False)
-        Dim ed As Control = CType(PI_Form.GetType().GetField("m_curEditor", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Form), Control)
-        If TypeOf ed Is Ctl_GcColorNum Then
-            DirectCast(ed, Ctl_GcColorNum).Value = CDec(PI_Value)
-            DirectCast(ed, Ctl_GcColorNum).Modified = True
-        Else
-            DirectCast(ed, Ctl_GcColorText).Text = CStr(PI_Value)
-            DirectCast(ed, Ctl_GcColorText).Modified = True
-        End If
-        Invoke(PI_Form, "CellUpdateFromEditor", New Object() {Nothing})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>
-    ''' PI_Action（入力から F5 まで）を実行して更新の非同期処理が終わるまで、開いたメッセージボックスの文言を集めて閉じる
-    ''' </summary>
-    Private Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
-        Dim texts As New List(Of String)
-        Dim handled As New HashSet(Of Form)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Main OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
-                        handled.Add(frm)
-                        For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-                            If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
-                        Next
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-            Dim bw = CType(PI_Main.GetType().GetProperty("bgwKousin", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Main), BackgroundWorker)
-            Dim sw As Stopwatch = Stopwatch.StartNew()
-            Do
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-                Application.DoEvents()
-            Loop While (bw.IsBusy OrElse Not PI_Main.Enabled OrElse texts.Count = 0) AndAlso sw.Elapsed.TotalSeconds < 30
-        End Using
-        Return texts
-    End Function
 
     <Fact>
     Public Sub F5_NewOrder_WritesHeaderAndDetail()

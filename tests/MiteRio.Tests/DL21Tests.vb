@@ -3,7 +3,6 @@ Option Explicit On
 Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Reflection
-Imports System.Text
 Imports FarPoint.Win.Spread
 Imports OfficeOpenXml
 Imports Xunit
@@ -17,40 +16,15 @@ Imports Xunit
 ''' </summary>
 <Collection("FK01")>
 Public Class DL21Tests
-    Implements IDisposable
+    Inherits ProgramTestBase
 
     Private Const C_KAI As String = "0001"
     Private Const C_HDATA_NO As Integer = 921001
-    Private ReadOnly m_dir As String
-    Private ReadOnly m_saved As Object()
 
     Public Sub New()
-        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
-                                FK01.gstrPgNm, FK01.gstrMyTmpDirNm, FK01.gstrMyPgIniFullPath, FK01.gstrXlsDirNm}
-        m_dir = Path.Combine(Path.GetTempPath(), "DL21Tests_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
-        FK01.gstrKaiCd = C_KAI
-        FK01.gstrInpMan = "9999"
-        FK01.gstrTanmatu = "ZT21"
-        FK01.gstrTanmatuName = "ZTPC21"
-        FK01.gstrPgID = "DL21"
-        FK01.gstrPgNm = "注文書"
+        MyBase.New("DL21", C_KAI, "ZT21", "ZTPC21", "注文書")
         FK01.gstrMyTmpDirNm = m_dir
-        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_DL21.ini")
         FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(DL21Tests).Assembly.Location)
-        'FK01_Initialize と同じく会社・担当者・運用情報を読む
-        Dim args As Object() = {""}
-        Assert.Equal(0, CInt(GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)))
-        Cleanup()
 
         Ins("M42_SIRSK", "SIRSK_CD,SIRSK_NM1,KEISYO_NM,GAIKOKU_FL,CNTER", "ZP21S", "Ｚ発注先", "御中", 0, 0)
         Ins("D21_HTU_HD", "HDATA_NO,HTU_NO,DEN_YMD,SIRSK_CD,SIRSK_NM1,NOUKI_YMD,KENMEI,DENHA_FL,CHECK_FL,CNTER,INPMAN",
@@ -71,7 +45,7 @@ Public Class DL21Tests
         Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, prms.ToArray))
     End Sub
 
-    Private Sub Cleanup()
+    Protected Overrides Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM D22_HTU_BD WHERE KAISYA_CD = @kai AND HDATA_NO = @no", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_HDATA_NO))
         FK01.gcnnMain.RunSql("DELETE FROM D21_HTU_HD WHERE KAISYA_CD = @kai AND HDATA_NO = @no", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_HDATA_NO))
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = 'ZP21S'", 0, New SqlParameter("@kai", C_KAI))
@@ -79,29 +53,6 @@ Public Class DL21Tests
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Cleanup()
-        FK01.gcnnMain.Dispose()
-        FK01.gcnnMain = CType(m_saved(0), Com01)
-        FK01.gstrKaiCd = CStr(m_saved(1))
-        FK01.gstrInpMan = CStr(m_saved(2))
-        FK01.gstrTanmatu = CStr(m_saved(3))
-        FK01.gstrTanmatuName = CStr(m_saved(4))
-        FK01.gstrPgID = CStr(m_saved(5))
-        FK01.gstrPgNm = CStr(m_saved(6))
-        FK01.gstrMyTmpDirNm = CStr(m_saved(7))
-        FK01.gstrMyPgIniFullPath = CStr(m_saved(8))
-        FK01.gstrXlsDirNm = CStr(m_saved(9))
-        Try
-            Directory.Delete(m_dir, True)
-        Catch
-        End Try
-    End Sub
-
-    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
-        Return CType(PI_Form.Controls.Find(PI_Name, True)(0), T)
-    End Function
 
     ''' <summary>書き出した帳票の値（空でないセル）</summary>
     Private Function Values(ByVal PI_DocNm As String) As List(Of String)

@@ -24,15 +24,7 @@ Public Class F15Tests
         m_cpDir = Path.Combine(m_dir, "cp")
         Directory.CreateDirectory(m_bkDir)
         Directory.CreateDirectory(m_cpDir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
+        FK01.gcnnMain = ProgramTestBase.OpenMainDb(m_dir)
         FK01.gstrKaiCd = "ZT01"
         FK01.gstrInpMan = "9999"
         FK01.gstrPgID = MDL_F15_Main.C_PG_ID

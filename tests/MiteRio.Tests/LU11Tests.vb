@@ -1,9 +1,7 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
-Imports System.IO
 Imports System.Reflection
-Imports System.Text
 Imports FarPoint.Win.Spread
 Imports Xunit
 
@@ -15,35 +13,13 @@ Imports Xunit
 ''' </summary>
 <Collection("FK01")>
 Public Class LU11Tests
-    Implements IDisposable
+    Inherits ProgramTestBase
 
     Private Const C_KAI As String = "ZT87"
-    Private ReadOnly m_dir As String
-    Private ReadOnly m_saved As Object()
 
     Public Sub New()
-        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
-                                FK01.gstrPgNm, FK01.gstrMyTmpDirNm, FK01.gstrMyPgIniFullPath}
-        m_dir = Path.Combine(Path.GetTempPath(), "LU11Tests_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
-        FK01.gstrKaiCd = C_KAI
-        FK01.gstrInpMan = "9999"
-        FK01.gstrTanmatu = "ZT87"
-        FK01.gstrTanmatuName = "ZTPC87"
-        FK01.gstrPgID = "LU11"
-        FK01.gstrPgNm = "請求一覧表"
+        MyBase.New("LU11", C_KAI, "ZT87", "ZTPC87", "請求一覧表", PI_LoadLogin:=False)
         FK01.gstrMyTmpDirNm = m_dir
-        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_LU11.ini")
-        Cleanup()
 
         '伝区：売上 510・入金 610（掛）
         Ins("C06_DENKU", "DENKU_CD,DEN_BNR_CD,DENKU_NM,DENKU_RM,GENKAKE_FL,SIYO_KBN", "510", "5", "売上", "売上", 1, 1)
@@ -81,33 +57,11 @@ Public Class LU11Tests
             PI_Ymd, PI_Seqsk, PI_Seqsk, PI_Denku, PI_DenBnr, 1, PI_DataNo, PI_ZeiOff, PI_Ikkatu, 0D)
     End Sub
 
-    Private Sub Cleanup()
+    Protected Overrides Sub Cleanup()
         For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "M63_SEQSK_ZAN", "R12_SEIQ", "WLU11_SEIQ_ITIRAN", "C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
         Next
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Cleanup()
-        FK01.gcnnMain.Dispose()
-        FK01.gcnnMain = CType(m_saved(0), Com01)
-        FK01.gstrKaiCd = CStr(m_saved(1))
-        FK01.gstrInpMan = CStr(m_saved(2))
-        FK01.gstrTanmatu = CStr(m_saved(3))
-        FK01.gstrTanmatuName = CStr(m_saved(4))
-        FK01.gstrPgID = CStr(m_saved(5))
-        FK01.gstrPgNm = CStr(m_saved(6))
-        FK01.gstrMyTmpDirNm = CStr(m_saved(7))
-        FK01.gstrMyPgIniFullPath = CStr(m_saved(8))
-        Try
-            Directory.Delete(m_dir, True)
-        Catch
-        End Try
-    End Sub
-
-    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
-        Return CType(PI_Form.Controls.Find(PI_Name, True)(0), T)
-    End Function
 
     ''' <summary>締切日を入れて検索（F1）を押す。その間に出たメッセージの本文を返す（出なければ空）</summary>
     Private Shared Function Search(ByVal PI_Form As Form, ByVal PI_SimeYmd As String) As List(Of String)

@@ -1,9 +1,7 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
-Imports System.IO
 Imports System.Reflection
-Imports System.Text
 Imports FarPoint.Win.Spread
 Imports Xunit
 
@@ -15,59 +13,19 @@ Imports Xunit
 ''' </summary>
 <Collection("FK01")>
 Public Class M50Tests
-    Implements IDisposable
+    Inherits ProgramTestBase
 
     Private Const C_KAI As String = "0001"
-    Private ReadOnly m_dir As String
-    Private ReadOnly m_saved As Object()
 
     Public Sub New()
-        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
-                                FK01.gstrMyPgIniFullPath}
-        m_dir = Path.Combine(Path.GetTempPath(), "M50Tests_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
-        FK01.gstrKaiCd = C_KAI
-        FK01.gstrInpMan = "9999"
-        FK01.gstrTanmatu = "ZT01"
-        FK01.gstrTanmatuName = "ZTPC1"
-        FK01.gstrPgID = "M50"
-        FK01.gstrMyPgIniFullPath = Path.Combine(m_dir, "FkHb_M50.ini")
-        'FK01_Initialize と同じく会社・担当者・このプログラムの権限を読む
-        Dim args As Object() = {""}
-        Assert.Equal(0, CInt(GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)))
-        Cleanup()
+        MyBase.New("M50", C_KAI)
     End Sub
 
-    Private Sub Cleanup()
+    Protected Overrides Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD LIKE 'ZS%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Cleanup()
-        FK01.gcnnMain.Dispose()
-        FK01.gcnnMain = CType(m_saved(0), Com01)
-        FK01.gstrKaiCd = CStr(m_saved(1))
-        FK01.gstrInpMan = CStr(m_saved(2))
-        FK01.gstrTanmatu = CStr(m_saved(3))
-        FK01.gstrTanmatuName = CStr(m_saved(4))
-        FK01.gstrPgID = CStr(m_saved(5))
-        FK01.gstrMyPgIniFullPath = CStr(m_saved(6))
-        Try
-            Directory.Delete(m_dir, True)
-        Catch
-        End Try
     End Sub
 
     ''' <summary>倉庫を1件、倉庫マスタのクラスで登録する</summary>
@@ -95,10 +53,6 @@ Public Class M50Tests
         Return ret
     End Function
 
-    Private Shared Function Ctl(Of T As Control)(ByVal PI_Form As Form, ByVal PI_Name As String) As T
-        Return CType(PI_Form.Controls.Find(PI_Name, True)(0), T)
-    End Function
-
     ''' <summary>画面の非同期処理（表示・登録）が終わるまでメッセージを回す</summary>
     Private Shared Sub WaitIdle(ByVal PI_Form As Form)
         Dim sw As Stopwatch = Stopwatch.StartNew()
@@ -116,29 +70,10 @@ Public Class M50Tests
     End Sub
 
     ''' <summary>
-    ''' PI_Action を実行して画面の処理が終わるまで、開いたメッセージボックスの文言を集めて閉じる
+    ''' PI_Action を実行して画面の処理（表示・登録）が終わるまで、開いたメッセージボックスの文言を集めて閉じる
     ''' </summary>
-    Private Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
-        Dim texts As New List(Of String)
-        Dim handled As New HashSet(Of Form)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Main OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
-                        handled.Add(frm)
-                        '文言はメッセージボックスの文字列のフィールドにある
-                        For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-                            If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
-                        Next
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-            WaitIdle(PI_Main)
-        End Using
-        Return texts
+    Private Shared Shadows Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
+        Return ProgramTestBase.WithMessages(PI_Main, PI_Action, Sub(texts) WaitIdle(PI_Main))
     End Function
 
     ''' <summary>一覧表示（F8）にしてコード ZS～を表示（F1）した画面</summary>
@@ -155,11 +90,6 @@ Public Class M50Tests
         WaitIdle(f)
         Return f
     End Function
-
-    ''' <summary>画面の処理（F キーの処理など）を呼ぶ</summary>
-    Private Shared Sub Invoke(ByVal PI_Form As Form, ByVal PI_Name As String, ByVal ParamArray PI_Args() As Object)
-        PI_Form.GetType().GetMethod(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Form, If(PI_Args.Length = 0, Nothing, PI_Args))
-    End Sub
 
     Private Shared Sub F5(ByVal PI_Form As Form)
         Invoke(PI_Form, "SubF5Syori")

@@ -3,7 +3,6 @@ Option Explicit On
 Imports System.Data.SqlClient
 Imports System.IO
 Imports System.Reflection
-Imports System.Text
 Imports Xunit
 
 ''' <summary>
@@ -15,38 +14,18 @@ Imports Xunit
 ''' </summary>
 <Collection("FK01")>
 Public Class MenuTests
-    Implements IDisposable
+    Inherits ProgramTestBase
 
     Private Const C_TAN As String = "ZT63"
     Private Const C_PASS As String = "zt63pw"
-    Private ReadOnly m_dir As String
-    Private ReadOnly m_saved As Object()
 
     Public Sub New()
-        m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gstrInpMan, FK01.gstrTanmatu, FK01.gstrTanmatuName, FK01.gstrPgID,
-                                FK01.gstrMyIniFullPath, FK01.gstrRegDirNm}
-        m_dir = Path.Combine(Path.GetTempPath(), "MenuTests_" & Guid.NewGuid.ToString("N"))
-        Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
-        FK01.gstrKaiCd = "0001"
-        FK01.gstrInpMan = "9999"
-        FK01.gstrTanmatu = C_TAN
-        FK01.gstrTanmatuName = "ZTPC63"
-        FK01.gstrPgID = "Menu"
+        MyBase.New("Menu", "0001", C_TAN, "ZTPC63", PI_LoadLogin:=False)
         FK01.gstrRegDirNm = m_dir
         FK01.gstrMyIniFullPath = Path.Combine(m_dir, "FkHanbai.ini")
-        Cleanup()
     End Sub
 
-    Private Sub Cleanup()
+    Protected Overrides Sub Cleanup()
         Dim tan As New SqlParameter("@tan", C_TAN)
         With FK01.gcnnMain
             .RollBack()
@@ -57,23 +36,6 @@ Public Class MenuTests
             .RunSql("DELETE FROM C16_OPERATION_LOG WHERE TANID = @tan", 0, New SqlParameter("@tan", C_TAN))
             .RunSql("DELETE FROM C13_KINSI_PG WHERE PG_ID LIKE 'ZT%'")
         End With
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Cleanup()
-        FK01.gcnnMain.Dispose()
-        FK01.gcnnMain = CType(m_saved(0), Com01)
-        FK01.gstrKaiCd = CStr(m_saved(1))
-        FK01.gstrInpMan = CStr(m_saved(2))
-        FK01.gstrTanmatu = CStr(m_saved(3))
-        FK01.gstrTanmatuName = CStr(m_saved(4))
-        FK01.gstrPgID = CStr(m_saved(5))
-        FK01.gstrMyIniFullPath = CStr(m_saved(6))
-        FK01.gstrRegDirNm = CStr(m_saved(7))
-        Try
-            Directory.Delete(m_dir, True)
-        Catch
-        End Try
     End Sub
 
     ''' <summary>メニューのモジュール MDL_Main（FkHanbai.exe の中、Friend）の関数を呼ぶ</summary>

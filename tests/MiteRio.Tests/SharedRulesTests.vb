@@ -2,7 +2,6 @@ Option Explicit On
 
 Imports System.Data.SqlClient
 Imports System.IO
-Imports System.Text
 Imports Xunit
 
 ''' <summary>
@@ -23,15 +22,7 @@ Public Class SharedRulesTests
         m_saved = New Object() {FK01.gcnnMain, FK01.gstrKaiCd, FK01.gKetaTANKA_SYOSU_DISP}
         m_dir = Path.Combine(Path.GetTempPath(), "SharedRulesTests_" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(m_dir)
-        Dim udl As String = Path.Combine(m_dir, "MainDB.udl")
-        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")
-        File.WriteAllText(udl, "[oledb]" & vbCrLf &
-                          "; Everything after this line is an OLE DB initstring" & vbCrLf &
-                          "Provider=SQLOLEDB.1;Persist Security Info=False;User ID=sa;Initial Catalog=MiteRio;Data Source=127.0.0.1" &
-                          If(String.IsNullOrEmpty(port), "", "," & port) & vbCrLf, Encoding.Unicode)
-        FK01.gcnnMain = New Com01
-        Assert.Equal(0, FK01.gcnnMain.SetConnectionString("", udl))
-        FK01.gcnnMain.m_logDir = m_dir
+        FK01.gcnnMain = ProgramTestBase.OpenMainDb(m_dir)
         FK01.gstrKaiCd = C_KAISYA
         Cleanup()
     End Sub
