@@ -6,7 +6,10 @@
 # Needs Debian's cups and cups-client (installed by .ci/run). Usage: bash stubs/printer/start.sh
 command -v cupsd >/dev/null 2>&1 || { echo "cups is not installed: no printer"; exit 0; }
 grep -q "^FileDevice Yes" /etc/cups/cups-files.conf 2>/dev/null || echo "FileDevice Yes" >> /etc/cups/cups-files.conf
-lpstat -r >/dev/null 2>&1 || { cupsd; sleep 2; }
+if ! lpstat -r 2>/dev/null | grep -q "is running"; then
+    cupsd
+    for i in $(seq 1 30); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 1; done
+fi
 mkdir -p /tmp/printer
 if ! lpstat -p MiteRioPrinter >/dev/null 2>&1; then
     lpadmin -p MiteRioPrinter -E -v file:///tmp/printer/out.prn -m raw 2>/dev/null
