@@ -675,7 +675,7 @@ Partial Public Class CustomerEntryForm
 
                         '回収方法チェック時の読込回収方法リストに使用回収方法がなかった時は同じキーでSELECT
                         ' チェック処理で使用回収方法マスタチェックは行っているので成功した 且つ 自動引落用なら読込リストに使用回収方法がなかった時のみ
-                        Dim lst As New List(Of CollectionRepository.gtypKaisyu)
+                        Dim lst As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
                         ' 0D is passed as the second key. Any nonzero return counts as failure,
                         ' and the callee's message is replaced by fixed text.
                         intRtn = m_clsKaisyu.GetKaisyu(lst, strMsgErr, ctl.Text.Trim(), 0D)

@@ -285,7 +285,7 @@ Partial Public Class CustomerEntryForm
                     typToksk.JIDO_BANK_NM = txtJidoBankNm.Text      '自動引落用_銀行名
                     typToksk.JIDO_SITEN_CD = txtJidoSitenCd.Text    '自動引落用_支店コード
                     typToksk.JIDO_SITEN_NM = txtJidoSitenNm.Text    '自動引落用_支店名
-                    typToksk.JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked, genmKozaSyu.Futu, genmKozaSyu.Touza) '自動引落用_預金種別
+                    typToksk.JIDO_KOZA_SYU = If(radJidoKozaSyu_Futu.Checked, genmKozaSyu.Futu, genmKozaSyu.Toza) '自動引落用_預金種別
                     typToksk.JIDO_KOZA_NO = txtJidoKozaNo.Text      '自動引落用_口座番号 
                     typToksk.JIDO_MEIGI = txtJidoMeigi.Text         '自動引落用_預金名義
                     typToksk.YAYOI_HJO = AccountingRemarkBox.Text   '弥生補助科目コード

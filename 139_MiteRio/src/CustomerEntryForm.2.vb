@@ -72,7 +72,7 @@ Partial Public Class CustomerEntryForm
 
             MDL_M32_Main.m_clsToksk = New CLS_M32_Toksk(FK01.gcnnMain)
             MDL_M32_Main.m_clsTokskBnr = New CLS_M31_TokskBnr(FK01.gcnnMain)
-            MDL_M32_Main.m_clsKaisyu = New CollectionRepository(FK01.gcnnMain)
+            MDL_M32_Main.m_clsKaisyu = New CLS_M23_Kaisyu(FK01.gcnnMain)
 
             m_tokskData = New List(Of CLS_M32_Toksk.gtypToksk)
 

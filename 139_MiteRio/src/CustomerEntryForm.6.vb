@@ -5,6 +5,125 @@ Partial Public Class CustomerEntryForm
     Inherits FRM_COM01_001
 
     '定数定義 
+    '列番号（enmCol の列）
+    Private Const C_COL_DEL As Integer = enmCol.DelBtn
+    Private Const C_COL_START_DATA As Integer = enmCol.Code
+    Private Const C_COL_TokskCd As Integer = enmCol.Code
+    Private Const C_COL_TOKSK_RN As Integer = enmCol.Name1
+    Private Const C_COL_TOKSK_A_RN As Integer = enmCol.Name2
+    Private Const C_COL_KEISYO_NM As Integer = enmCol.KeisyoNm
+    Private Const C_COL_TOKSK_RN_KJ As Integer = enmCol.ShortName
+    Private Const C_COL_KANA As Integer = enmCol.KanaName
+    Private Const C_COL_GaikokuFl As Integer = enmCol.ForeignFlag
+    Private Const C_COL_GaikokuFl_Nm As Integer = enmCol.ForeignFlagName
+    Private Const C_COL_TUKA_CD As Integer = enmCol.CurrencyCode
+    Private Const C_COL_POST_NO As Integer = enmCol.PostNo
+    Private Const C_COL_ADR_1 As Integer = enmCol.Address1
+    Private Const C_COL_ADR_2 As Integer = enmCol.Address2
+    Private Const C_COL_ADR_3 As Integer = enmCol.Address3
+    Private Const C_COL_ADR_4 As Integer = enmCol.Address4
+    Private Const C_COL_TELNO As Integer = enmCol.Telno
+    Private Const C_COL_FAXNO As Integer = enmCol.FaxNumber
+    Private Const C_COL_MAILADDRESS As Integer = enmCol.Mail
+    Private Const C_COL_WebURL As Integer = enmCol.Url
+    Private Const C_COL_BIKO_1 As Integer = enmCol.Remarks
+    Private Const C_COL_BIKO_2 As Integer = enmCol.Remarks2
+    Private Const C_COL_BIKO_3 As Integer = enmCol.Remarks3
+    Private Const C_COL_TANCYO_CD As Integer = enmCol.SalesStaffCode
+    Private Const C_COL_TANCYO_RN_CD As Integer = enmCol.SalesStaffName
+    Private Const C_COL_JIG_CD As Integer = enmCol.BusinessCode
+    Private Const C_COL_JIG_RN As Integer = enmCol.BusinessName
+    Private Const C_COL_SIYO_FL_SKY As Integer = enmCol.ParentFlag
+    Private Const C_COL_SIYO_FL_SKY_Nm As Integer = enmCol.ParentFlagName
+    Private Const C_COL_SKY_GRP_CD As Integer = enmCol.NyukinGrpKbn
+    Private Const C_COL_SIME_YMD_KEISIKI As Integer = enmCol.SimeTypeNm
+    Private Const C_COL_SIME_YMD As Integer = enmCol.SimeYmd1
+    Private Const C_COL_YSN_JKY_STYMD As Integer = enmCol.Ysn_t_day
+    Private Const C_COL_YSN_JKY_GAK As Integer = enmCol.BudgetTargetAmount
+    Private Const C_COL_YSN_RNJ_STYMD As Integer = enmCol.Ysn_r_day
+    Private Const C_COL_YSN_RNJ_GAK As Integer = enmCol.BudgetResultAmount
+    Private Const C_COL_SEKY_PRN_FL As Integer = enmCol.InvoicePrintFlag
+    Private Const C_COL_SEKY_PRN_FL_Nm As Integer = enmCol.InvoicePrintFlagName
+    Private Const C_COL_TSHBT As Integer = enmCol.TokskSyubetu
+    Private Const C_COL_TSHBT_Nm As Integer = enmCol.TokskSyubetuNm
+    Private Const C_COL_TESYURYO_TNTKB As Integer = enmCol.TesuuryoFl
+    Private Const C_COL_TESYURYO_TNTKB_Nm As Integer = enmCol.TesuuryoFlNm
+    Private Const C_COL_TEGATA_SITE As Integer = enmCol.TegataSite
+    Private Const C_COL_KZA_KBN_1 As Integer = enmCol.AccountCode
+    Private Const C_COL_KZA_KBN_2 As Integer = enmCol.AccountName
+    Private Const C_COL_SOSAI_SIR_CD As Integer = enmCol.SousaiSirskCd
+    Private Const C_COL_SS_RN_CD As Integer = enmCol.SousaiSirskRm
+    Private Const C_COL_IRAININ_NM As Integer = enmCol.IraininNm
+    Private Const C_COL_FB_HRK_KZA_DATA_SKS_FL As Integer = enmCol.AutoDebitRequired
+    Private Const C_COL_JIDO_HIKI_KOZA_SITEI As Integer = enmCol.JidoHikiKozaFl
+    Private Const C_COL_JIDO_HIKI_KOZA_SITEI_Nm As Integer = enmCol.AutoDebitAccountFlagName
+    Private Const C_COL_JIDO_BANK_CD As Integer = enmCol.JidoBankCd
+    Private Const C_COL_JIDO_BANK_NM As Integer = enmCol.JidoBankNm
+    Private Const C_COL_JIDO_SITEN_CD As Integer = enmCol.JidoSitenCd
+    Private Const C_COL_JIDO_SITEN_NM As Integer = enmCol.JidoSitenNm
+    Private Const C_COL_JIDO_KOZA_SYU As Integer = enmCol.JidoKozaSyu
+    Private Const C_COL_JIDO_KOZA_SYU_Nm As Integer = enmCol.JidoKozaSyuNm
+    Private Const C_COL_JIDO_KOZA_NO As Integer = enmCol.JidoKozaNo
+    Private Const C_COL_JIDO_KOZA_MEIGI As Integer = enmCol.JidoMeigi
+    Private Const C_COL_TAX_PROC_FL As Integer = enmCol.TaxProcFl
+    Private Const C_COL_TAX_PROC_FL_Nm As Integer = enmCol.TaxProcFlNm
+    Private Const C_COL_TAX_HSU_FL As Integer = enmCol.TaxRoundingFlag
+    Private Const C_COL_TAX_HSU_FL_Nm As Integer = enmCol.TaxRoundingFlagName
+    Private Const C_COL_KNG_HSU_FL As Integer = enmCol.ExchangeRoundingFlag
+    Private Const C_COL_KNG_HSU_FL_Nm As Integer = enmCol.ExchangeRoundingFlagName
+    Private Const C_COL_TKA_SYURUI As Integer = enmCol.TkaSyurui
+    Private Const C_COL_TKA_SYURUI_Nm As Integer = enmCol.TkaSyuruiNm
+    Private Const C_COL_TKA_KAKE_RATE As Integer = enmCol.TkaKakeRate
+    Private Const C_COL_SKY_TANCYO As Integer = enmCol.Gotantou
+    Private Const C_COL_NHN_PRN_FL As Integer = enmCol.DeliveryPrintFlag
+    Private Const C_COL_NHN_PRN_FL_Nm As Integer = enmCol.DeliveryPrintFlagName
+    Private Const C_COL_KAIGAI_PRN_FL_Nm As Integer = enmCol.ForeignReceiptPrintFlagName
+    Private Const C_COL_KBNSET1_CD As Integer = enmCol.TokskKbn1
+    Private Const C_COL_KBNSET2_CD As Integer = enmCol.TokskKbn2
+    Private Const C_COL_KBNSET3_CD As Integer = enmCol.TokskKbn3
+    Private Const C_COL_KBNSET4_CD As Integer = enmCol.TokskKbn4
+    Private Const C_COL_KBNSET5_CD As Integer = enmCol.TokskKbn5
+    Private Const C_COL_TOKBNR1_CD As Integer = enmCol.SpecialBannerCode1
+    Private Const C_COL_TOKBNR2_CD As Integer = enmCol.SpecialBannerCode2
+    Private Const C_COL_TOKBNR3_CD As Integer = enmCol.SpecialBannerCode3
+    Private Const C_COL_TOKBNR4_CD As Integer = enmCol.SpecialBannerCode4
+    Private Const C_COL_TOKBNR5_CD As Integer = enmCol.SpecialBannerCode5
+    Private Const C_COL_TIKU_CD_1 As Integer = enmCol.RegionCode
+    Private Const C_COL_TIKU_CD_2 As Integer = enmCol.RegionName
+    Private Const C_COL_UNSOKAI_CD As Integer = enmCol.UnsouCd
+    Private Const C_COL_UN_RN_CD As Integer = enmCol.UnsouNm
+    Private Const C_COL_SFKM_CD As Integer = enmCol.SoufuCd
+    Private Const C_COL_SF_RN_CD As Integer = enmCol.SoufuRm
+    Private Const C_COL_YAY_HJ As Integer = enmCol.YayoiSlip
+    Private Const C_COL_KJ_TRI_CD As Integer = enmCol.BugyoTorisk
+    Private Const C_COL_DAI_DAIJN_HJ_CD As Integer = enmCol.DaijinHjo
+    Private Const C_COL_SIYO_FL As Integer = enmCol.UsageType
+    Private Const C_COL_SIYO_FL_Nm As Integer = enmCol.UsageTypeName
+    Private Const C_COL_SEQ_SIME_YMD As Integer = enmCol.SeiqSimYmd
+    Private Const C_COL_SEQ_KAKUTEI_YMD As Integer = enmCol.BillingConfirmDate
+    Private Const C_COL_REGIST_DT As Integer = enmCol.RegisterDate
+    Private Const C_COL_UPDDATE As Integer = enmCol.MaintenanceDate
+    Private Const C_COL_INSTID As Integer = enmCol.Inpman
+    Private Const C_COL_UPD_KOSIN_KAISU As Integer = enmCol.Cnter
+
+    '追加行の規定値（SpdAddRow の各行のコメントの値）
+    Private Const DEF_OK As Integer = 0
+    Private Const DEF_TOKSK_D_KBN As String = "0"
+    Private Const DEF_TOKSK_TUKA_CD As String = "JPY"
+    Private Const DEF_TOKSK_TSHBT As String = "0"
+    Private Const DEF_SIYO_FL_ENABLE As String = "1"
+    Private Const DEF_NYUKIN_GRP As String = "0"
+    Private Const DEF_SKYSK_CD As String = "    "
+    Private Const DEF_SKYSK_GRP_CD As String = "    "
+    Private Const DEF_JOBI_STYMD As String = "        "
+    Private Const DEF_TAX_HSU_FL As String = "0"
+    Private Const DEF_KNG_HSU_FL As String = "0"
+    Private Const DEF_TANKA_SYURUI As String = "0"
+    Private Const DEF_NHN_PRN_KBN As String = "1"
+    Private Const DEF_SEKY_PRN_KBN As String = "1"
+    Private Const DEF_TESYURYO_TNTKB As String = "0"
+    Private Const DEF_JIDO_KOZA_SYUBETU As String = "1"
+    Private Const C_FGN_DISPKBN_NONE As Integer = 0      '請求書発行状況なし（CreateSeiqSimString の 1 以外）
 
     ''' <summary>
     ''' スプレッドに行追加
@@ -85,12 +204,6 @@ Partial Public Class CustomerEntryForm
 
                 '締日 規定値：月末(99)
                 .Cells(intRow, C_COL_SIME_YMD).Text = CStr(99)
-
-                '請求書計算開始日 規定値：0(当月)
-                .Cells(intRow, C_COL_KAKU).Text = CStr(0)
-
-                '客用数量丸め単位 規定値：0(丸めなし) 
-                .Cells(intRow, C_COL_KAYKU_SUURYO_RND_TANNI).Text = CStr(0)
 
                 '請求先 規定値：なし"    "
                 .Cells(intRow, 45).Text = DEF_SKYSK_CD
@@ -329,8 +442,8 @@ Partial Public Class CustomerEntryForm
             Case C_COL_JIG_RN   '事業所
                 lblSetumei.Text = "【事業所】事業所を指定すると検索の絞込みに利用できます。帳票によっては事業所ごとに出力・集計されます"
 
-            ' All ten customer classification columns share one help text.
-            Case C_COL_TOKBNR1_CD, C_COL_TOKBNR2_CD, C_COL_TOKBNR3_CD, C_COL_TOKBNR4_CD, C_COL_TOKBNR5_CD, C_COL_TOKBNR6_CD, C_COL_TOKBNR7_CD, C_COL_TOKBNR8_CD, C_COL_TOKBNR9_CD, C_COL_TOKBNR10_CD   '得意先分類１コード後～得意先分類１０コード後
+            ' All five customer classification columns share one help text.
+            Case C_COL_TOKBNR1_CD, C_COL_TOKBNR2_CD, C_COL_TOKBNR3_CD, C_COL_TOKBNR4_CD, C_COL_TOKBNR5_CD   '得意先分類１コード後～得意先分類５コード後
                 lblSetumei.Text = "【得意先分類】帳票によっては得意先分類ごとに出力・集計されます"
 
             Case C_COL_TANCYO_CD, C_COL_TANCYO_RN_CD   '担当者コード,担当者名略名

@@ -186,7 +186,7 @@ Partial Public Class CustomerEntryForm
 
     ''' <summary>
     ''' Fills the grid from m_tokskData, applies the column styles and cell locks, and moves the
-    ''' editor to the first row's DelFl cell.
+    ''' editor to the first row's DelBtn cell.
     ''' </summary>
     Private Sub bgWorkerHyoji_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorkerHyoji.RunWorkerCompleted
         Dim errmsg As String = ""
@@ -211,14 +211,14 @@ Partial Public Class CustomerEntryForm
                 ' row, so styling and filling are skipped.
                 If .RowCount <> 0 Then
                     'チェックボックス
-                    .Cells(0, enmCol.DelFl, .RowCount - 1, enmCol.DelFl).StyleName = C_STYLENAME_DELCHK
-                    ' The text style covers Cd through the last column. The integer, right-aligned
+                    .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
+                    ' The text style covers Code through the last column. The integer, right-aligned
                     ' and checkbox styles below must be assigned after it, or it would overwrite
                     ' them.
-                    .Cells(0, enmCol.Cd, .RowCount - 1, spdMaster.ActiveSheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                    .Cells(0, enmCol.Code, .RowCount - 1, spdMaster.ActiveSheet.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
-                    .Cells(0, enmCol.YsnTGak, .RowCount - 1, enmCol.YsnTGak).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, enmCol.YsnRGak, .RowCount - 1, enmCol.YsnRGak).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.BudgetTargetAmount, .RowCount - 1, enmCol.BudgetTargetAmount).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.BudgetResultAmount, .RowCount - 1, enmCol.BudgetResultAmount).StyleName = C_STYLENAME_INTEGER
                     .Cells(0, enmCol.TegataSite, .RowCount - 1, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER
                     .Cells(0, enmCol.TkaKakeRate, .RowCount - 1, enmCol.TkaKakeRate).StyleName = C_STYLENAME_INTEGER
                     .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
@@ -227,57 +227,57 @@ Partial Public Class CustomerEntryForm
                     .Cells(0, enmCol.DaijinHjo, .RowCount - 1, enmCol.DaijinHjo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                     'チェック欄
-                    .Cells(0, enmCol.JidoHikiYouhi, .RowCount - 1, enmCol.JidoHikiYouhi).StyleName = C_STYLENAME_DELCHK
+                    .Cells(0, enmCol.AutoDebitRequired, .RowCount - 1, enmCol.AutoDebitRequired).StyleName = C_STYLENAME_DELCHK
 
                     For intRowIdx As Integer = 0 To Me.m_tokskData.Count - 1
-                        .Cells(intRowIdx, enmCol.Cd).Text = Trim(Me.m_tokskData(intRowIdx).CD)
-                        .Cells(intRowIdx, enmCol.Nm1).Text = Trim(Me.m_tokskData(intRowIdx).NM1)
-                        .Cells(intRowIdx, enmCol.Nm2).Text = Trim(Me.m_tokskData(intRowIdx).NM2)
+                        .Cells(intRowIdx, enmCol.Code).Text = Trim(Me.m_tokskData(intRowIdx).CD)
+                        .Cells(intRowIdx, enmCol.Name1).Text = Trim(Me.m_tokskData(intRowIdx).NM1)
+                        .Cells(intRowIdx, enmCol.Name2).Text = Trim(Me.m_tokskData(intRowIdx).NM2)
                         .Cells(intRowIdx, enmCol.KeisyoNm).Text = Trim(Me.m_tokskData(intRowIdx).KEISYO_NM)
-                        .Cells(intRowIdx, enmCol.Rm).Text = Trim(Me.m_tokskData(intRowIdx).RM)
-                        .Cells(intRowIdx, enmCol.Km).Text = Trim(Me.m_tokskData(intRowIdx).KM)
+                        .Cells(intRowIdx, enmCol.ShortName).Text = Trim(Me.m_tokskData(intRowIdx).RM)
+                        .Cells(intRowIdx, enmCol.KanaName).Text = Trim(Me.m_tokskData(intRowIdx).KM)
                         .Cells(intRowIdx, enmCol.ForeignFlag).Text = Me.m_tokskData(intRowIdx).GAIKOKU_FL
                         ' Coded values are kept raw in one column, and their list name is shown in
                         ' the next column through GetValListNm.
-                        .Cells(intRowIdx, enmCol.GaikokuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGaikokuFl, Me.m_tokskData(intRowIdx).GAIKOKU_FL)
-                        .Cells(intRowIdx, enmCol.TukaCd).Text = Trim(Me.m_tokskData(intRowIdx).TUKA_CD)
+                        .Cells(intRowIdx, enmCol.ForeignFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGaikokuFl, Me.m_tokskData(intRowIdx).GAIKOKU_FL)
+                        .Cells(intRowIdx, enmCol.CurrencyCode).Text = Trim(Me.m_tokskData(intRowIdx).TUKA_CD)
                         .Cells(intRowIdx, enmCol.PostNo).Text = Trim(Me.m_tokskData(intRowIdx).POST_NO)
-                        .Cells(intRowIdx, enmCol.Adr1).Text = Trim(Me.m_tokskData(intRowIdx).ADR1)
-                        .Cells(intRowIdx, enmCol.Adr2).Text = Trim(Me.m_tokskData(intRowIdx).ADR2)
-                        .Cells(intRowIdx, enmCol.Adr3).Text = Trim(Me.m_tokskData(intRowIdx).ADR3)
-                        .Cells(intRowIdx, enmCol.Adr4).Text = Trim(Me.m_tokskData(intRowIdx).ADR4)
+                        .Cells(intRowIdx, enmCol.Address1).Text = Trim(Me.m_tokskData(intRowIdx).ADR1)
+                        .Cells(intRowIdx, enmCol.Address2).Text = Trim(Me.m_tokskData(intRowIdx).ADR2)
+                        .Cells(intRowIdx, enmCol.Address3).Text = Trim(Me.m_tokskData(intRowIdx).ADR3)
+                        .Cells(intRowIdx, enmCol.Address4).Text = Trim(Me.m_tokskData(intRowIdx).ADR4)
                         .Cells(intRowIdx, enmCol.TelNo).Text = Trim(Me.m_tokskData(intRowIdx).TELNO)
-                        .Cells(intRowIdx, enmCol.FaxNo).Text = Trim(Me.m_tokskData(intRowIdx).FAXNO)
+                        .Cells(intRowIdx, enmCol.FaxNumber).Text = Trim(Me.m_tokskData(intRowIdx).FAXNO)
                         .Cells(intRowIdx, enmCol.Mail).Text = Trim(Me.m_tokskData(intRowIdx).MAIL)
                         .Cells(intRowIdx, enmCol.Url).Text = Trim(Me.m_tokskData(intRowIdx).URL)
-                        .Cells(intRowIdx, enmCol.Bikou).Text = Trim(Me.m_tokskData(intRowIdx).BIKOU)
-                        .Cells(intRowIdx, enmCol.Bikou2).Text = Trim(Me.m_tokskData(intRowIdx).BIKOU2)
-                        .Cells(intRowIdx, enmCol.Bikou3).Text = Trim(Me.m_tokskData(intRowIdx).BIKOU3)
+                        .Cells(intRowIdx, enmCol.Remarks).Text = Trim(Me.m_tokskData(intRowIdx).BIKOU)
+                        .Cells(intRowIdx, enmCol.Remarks2).Text = Trim(Me.m_tokskData(intRowIdx).BIKOU2)
+                        .Cells(intRowIdx, enmCol.Remarks3).Text = Trim(Me.m_tokskData(intRowIdx).BIKOU3)
                         .Cells(intRowIdx, enmCol.TokskKbn1).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_KBN1)
                         .Cells(intRowIdx, enmCol.TokskKbn2).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_KBN2)
                         .Cells(intRowIdx, enmCol.TokskKbn3).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_KBN3)
                         .Cells(intRowIdx, enmCol.TokskKbn4).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_KBN4)
                         .Cells(intRowIdx, enmCol.TokskKbn5).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_KBN5)
                         .Cells(intRowIdx, enmCol.BusinessCode).Text = Trim(Me.m_tokskData(intRowIdx).JIGYOU_CD)
-                        .Cells(intRowIdx, enmCol.JigyouRm).Text = Trim(Me.m_tokskData(intRowIdx).JIGYOU_RM)
+                        .Cells(intRowIdx, enmCol.BusinessName).Text = Trim(Me.m_tokskData(intRowIdx).JIGYOU_RM)
                         .Cells(intRowIdx, enmCol.SpecialBannerCode1).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_CD1)
-                        .Cells(intRowIdx, enmCol.TokskBnrNm1).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM1)
+                        .Cells(intRowIdx, enmCol.SpecialBannerName1).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM1)
                         .Cells(intRowIdx, enmCol.SpecialBannerCode2).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_CD2)
-                        .Cells(intRowIdx, enmCol.TokskBnrNm2).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM2)
+                        .Cells(intRowIdx, enmCol.SpecialBannerName2).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM2)
                         .Cells(intRowIdx, enmCol.SpecialBannerCode3).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_CD3)
-                        .Cells(intRowIdx, enmCol.TokskBnrNm3).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM3)
+                        .Cells(intRowIdx, enmCol.SpecialBannerName3).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM3)
                         .Cells(intRowIdx, enmCol.SpecialBannerCode4).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_CD4)
-                        .Cells(intRowIdx, enmCol.TokskBnrNm4).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM4)
+                        .Cells(intRowIdx, enmCol.SpecialBannerName4).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM4)
                         .Cells(intRowIdx, enmCol.SpecialBannerCode5).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_CD5)
-                        .Cells(intRowIdx, enmCol.TokskBnrNm5).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM5)
-                        .Cells(intRowIdx, enmCol.EigTntCd).Text = Trim(Me.m_tokskData(intRowIdx).EIG_TNT_CD)
-                        .Cells(intRowIdx, enmCol.EigTntRm).Text = Trim(Me.m_tokskData(intRowIdx).EIG_TNT_RM)
+                        .Cells(intRowIdx, enmCol.SpecialBannerName5).Text = Trim(Me.m_tokskData(intRowIdx).TOKSK_BNR_NM5)
+                        .Cells(intRowIdx, enmCol.SalesStaffCode).Text = Trim(Me.m_tokskData(intRowIdx).EIG_TNT_CD)
+                        .Cells(intRowIdx, enmCol.SalesStaffName).Text = Trim(Me.m_tokskData(intRowIdx).EIG_TNT_RM)
                         .Cells(intRowIdx, enmCol.TokskSyubetu).Text = Me.m_tokskData(intRowIdx).TOKSK_SYUBETU
                         .Cells(intRowIdx, enmCol.TokskSyubetuNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTokskSyubetu, Me.m_tokskData(intRowIdx).TOKSK_SYUBETU)
                         .Cells(intRowIdx, enmCol.RegionCode).Text = Trim(Me.m_tokskData(intRowIdx).TIKU_CD)
-                        .Cells(intRowIdx, enmCol.TikuNm).Text = Trim(Me.m_tokskData(intRowIdx).TIKU_NM)
-                        .Cells(intRowIdx, enmCol.OyaFl).Text = Me.m_tokskData(intRowIdx).OYA_FL
-                        .Cells(intRowIdx, enmCol.OyaFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, Me.m_tokskData(intRowIdx).OYA_FL)
+                        .Cells(intRowIdx, enmCol.RegionName).Text = Trim(Me.m_tokskData(intRowIdx).TIKU_NM)
+                        .Cells(intRowIdx, enmCol.ParentFlag).Text = Me.m_tokskData(intRowIdx).OYA_FL
+                        .Cells(intRowIdx, enmCol.ParentFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSeqSiyoKbn, Me.m_tokskData(intRowIdx).OYA_FL)
                         .Cells(intRowIdx, enmCol.SequenceCode).Text = Trim(Me.m_tokskData(intRowIdx).SEQSK_CD)
                         .Cells(intRowIdx, enmCol.NyukinGrpKbn).Text = Trim(Me.m_tokskData(intRowIdx).NYUKIN_GRP_KBN)
 
@@ -289,14 +289,14 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.KaisyuNmTudo).Text = Me.m_tokskData(intRowIdx).KAISYU_NM_TUDO.Trim
 
                         .Cells(intRowIdx, enmCol.SimeYmd1).Value = Me.m_tokskData(intRowIdx).SIME_YMD1
-                        .Cells(intRowIdx, enmCol.KaisyuCd1).Text = Me.m_tokskData(intRowIdx).KAISYU_CD1.Trim
-                        .Cells(intRowIdx, enmCol.KaisyuNm1).Text = Me.m_tokskData(intRowIdx).KAISYU_NM1.Trim
+                        .Cells(intRowIdx, enmCol.CollectionCode1).Text = Me.m_tokskData(intRowIdx).KAISYU_CD1.Trim
+                        .Cells(intRowIdx, enmCol.CollectionName1).Text = Me.m_tokskData(intRowIdx).KAISYU_NM1.Trim
                         .Cells(intRowIdx, enmCol.SimeYmd2).Value = Me.m_tokskData(intRowIdx).SIME_YMD2
-                        .Cells(intRowIdx, enmCol.KaisyuCd2).Text = Me.m_tokskData(intRowIdx).KAISYU_CD2.Trim
-                        .Cells(intRowIdx, enmCol.KaisyuNm2).Text = Me.m_tokskData(intRowIdx).KAISYU_NM2.Trim
+                        .Cells(intRowIdx, enmCol.CollectionCode2).Text = Me.m_tokskData(intRowIdx).KAISYU_CD2.Trim
+                        .Cells(intRowIdx, enmCol.CollectionName2).Text = Me.m_tokskData(intRowIdx).KAISYU_NM2.Trim
                         .Cells(intRowIdx, enmCol.SimeYmd3).Value = Me.m_tokskData(intRowIdx).SIME_YMD3
-                        .Cells(intRowIdx, enmCol.KaisyuCd3).Text = Me.m_tokskData(intRowIdx).KAISYU_CD3.Trim
-                        .Cells(intRowIdx, enmCol.KaisyuNm3).Text = Me.m_tokskData(intRowIdx).KAISYU_NM3.Trim
+                        .Cells(intRowIdx, enmCol.CollectionCode3).Text = Me.m_tokskData(intRowIdx).KAISYU_CD3.Trim
+                        .Cells(intRowIdx, enmCol.CollectionName3).Text = Me.m_tokskData(intRowIdx).KAISYU_NM3.Trim
 
                         .Cells(intRowIdx, enmCol.ChuketMd).Value = Me.m_tokskData(intRowIdx).CHUKET_MD
                         .Cells(intRowIdx, enmCol.ChuketKaisyuCd).Text = Me.m_tokskData(intRowIdx).CHUKET_KAISYU_CD.Trim
@@ -305,28 +305,28 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.HonketMd).Value = Me.m_tokskData(intRowIdx).HONKET_MD
                         .Cells(intRowIdx, enmCol.HonketKaisyuCd).Text = Me.m_tokskData(intRowIdx).HONKET_KAISYU_CD.Trim
                         .Cells(intRowIdx, enmCol.HonketKaisyuNm).Text = Me.m_tokskData(intRowIdx).HONKET_KAISYU_NM.Trim
-                        .Cells(intRowIdx, enmCol.SimeTypeDisp).Text = CreateSimeTypeString(intRowIdx)
+                        .Cells(intRowIdx, enmCol.SimeTypeNm).Text = CreateSimeTypeString(intRowIdx)
 
-                        .Cells(intRowIdx, enmCol.YsnTDay).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_T_DAY))
-                        .Cells(intRowIdx, enmCol.YsnTGak).Value = Me.m_tokskData(intRowIdx).YSN_T_GAK
-                        .Cells(intRowIdx, enmCol.YsnRDay).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_R_DAY))
-                        .Cells(intRowIdx, enmCol.YsnRGak).Value = Me.m_tokskData(intRowIdx).YSN_R_GAK
+                        .Cells(intRowIdx, enmCol.Ysn_t_day).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_T_DAY))
+                        .Cells(intRowIdx, enmCol.BudgetTargetAmount).Value = Me.m_tokskData(intRowIdx).YSN_T_GAK
+                        .Cells(intRowIdx, enmCol.Ysn_r_day).Text = Com06.Com06_DayFmt(Trim(Me.m_tokskData(intRowIdx).YSN_R_DAY))
+                        .Cells(intRowIdx, enmCol.BudgetResultAmount).Value = Me.m_tokskData(intRowIdx).YSN_R_GAK
                         .Cells(intRowIdx, enmCol.TaxProcFl).Text = Me.m_tokskData(intRowIdx).TAX_PROC_FL
                         .Cells(intRowIdx, enmCol.TaxProcFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxProcFl, Me.m_tokskData(intRowIdx).TAX_PROC_FL)
-                        .Cells(intRowIdx, enmCol.TaxHsuFl).Text = Me.m_tokskData(intRowIdx).TAX_HSU_FL
-                        .Cells(intRowIdx, enmCol.TaxHsuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, Me.m_tokskData(intRowIdx).TAX_HSU_FL)
-                        .Cells(intRowIdx, enmCol.KngHsuFl).Text = Me.m_tokskData(intRowIdx).KNG_HSU_FL
-                        .Cells(intRowIdx, enmCol.KngHsuFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKngHsuFl, Me.m_tokskData(intRowIdx).KNG_HSU_FL)
+                        .Cells(intRowIdx, enmCol.TaxRoundingFlag).Text = Me.m_tokskData(intRowIdx).TAX_HSU_FL
+                        .Cells(intRowIdx, enmCol.TaxRoundingFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTaxHsuFl, Me.m_tokskData(intRowIdx).TAX_HSU_FL)
+                        .Cells(intRowIdx, enmCol.ExchangeRoundingFlag).Text = Me.m_tokskData(intRowIdx).KNG_HSU_FL
+                        .Cells(intRowIdx, enmCol.ExchangeRoundingFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listKngHsuFl, Me.m_tokskData(intRowIdx).KNG_HSU_FL)
                         .Cells(intRowIdx, enmCol.TkaSyurui).Text = Me.m_tokskData(intRowIdx).TKA_SYURUI
                         .Cells(intRowIdx, enmCol.TkaSyuruiNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTkaSyurui, Me.m_tokskData(intRowIdx).TKA_SYURUI)
                         .Cells(intRowIdx, enmCol.TkaKakeRate).Value = Me.m_tokskData(intRowIdx).TKA_KAKE_RATE
                         .Cells(intRowIdx, enmCol.Gotantou).Text = Trim(Me.m_tokskData(intRowIdx).GOTANTOU)
-                        .Cells(intRowIdx, enmCol.NhnPrnFl).Text = Me.m_tokskData(intRowIdx).NHN_PRN_FL
-                        .Cells(intRowIdx, enmCol.NhnPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, Me.m_tokskData(intRowIdx).NHN_PRN_FL)
-                        .Cells(intRowIdx, enmCol.SekPrnFl).Text = Me.m_tokskData(intRowIdx).SEK_PRN_FL
-                        .Cells(intRowIdx, enmCol.SekPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSekPrnFl, Me.m_tokskData(intRowIdx).SEK_PRN_FL)
+                        .Cells(intRowIdx, enmCol.DeliveryPrintFlag).Text = Me.m_tokskData(intRowIdx).NHN_PRN_FL
+                        .Cells(intRowIdx, enmCol.DeliveryPrintFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listNhnPrnFl, Me.m_tokskData(intRowIdx).NHN_PRN_FL)
+                        .Cells(intRowIdx, enmCol.InvoicePrintFlag).Text = Me.m_tokskData(intRowIdx).SEK_PRN_FL
+                        .Cells(intRowIdx, enmCol.InvoicePrintFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSekPrnFl, Me.m_tokskData(intRowIdx).SEK_PRN_FL)
 
-                        .Cells(intRowIdx, enmCol.GaiJyuPrnFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGaiJyuPrnFl, Me.m_tokskData(intRowIdx).GAI_JYU_PRN_FL)
+                        .Cells(intRowIdx, enmCol.ForeignReceiptPrintFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listGaiJyuPrnFl, Me.m_tokskData(intRowIdx).GAI_JYU_PRN_FL)
                         .Cells(intRowIdx, enmCol.UnsouCd).Text = Trim(Me.m_tokskData(intRowIdx).UNSOU_CD)
                         .Cells(intRowIdx, enmCol.UnsouNm).Text = Trim(Me.m_tokskData(intRowIdx).UNSOU_NM)
                         .Cells(intRowIdx, enmCol.SoufuCd).Text = Trim(Me.m_tokskData(intRowIdx).SOUFU_CD)
@@ -334,14 +334,14 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.TesuuryoFl).Text = Me.m_tokskData(intRowIdx).TESUURYO_FL
                         .Cells(intRowIdx, enmCol.TesuuryoFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listTesuuryoFl, Me.m_tokskData(intRowIdx).TESUURYO_FL)
                         .Cells(intRowIdx, enmCol.TegataSite).Value = Me.m_tokskData(intRowIdx).TEGATA_SITE
-                        .Cells(intRowIdx, enmCol.KozaCd).Text = Trim(Me.m_tokskData(intRowIdx).KOZA_CD)
-                        .Cells(intRowIdx, enmCol.KozaNm).Text = Trim(Me.m_tokskData(intRowIdx).KOZA_NM)
+                        .Cells(intRowIdx, enmCol.AccountCode).Text = Trim(Me.m_tokskData(intRowIdx).KOZA_CD)
+                        .Cells(intRowIdx, enmCol.AccountName).Text = Trim(Me.m_tokskData(intRowIdx).KOZA_NM)
                         .Cells(intRowIdx, enmCol.SousaiSirskCd).Text = Trim(Me.m_tokskData(intRowIdx).SOUSAI_SIRSK_CD)
                         .Cells(intRowIdx, enmCol.SousaiSirskRm).Text = Trim(Me.m_tokskData(intRowIdx).SOUSAI_SIRSK_RM)
                         .Cells(intRowIdx, enmCol.IraininNm).Text = Trim(Me.m_tokskData(intRowIdx).IRAININ_NM)
-                        .Cells(intRowIdx, enmCol.JidoHikiYouhi).Value = Me.m_tokskData(intRowIdx).JIDO_HIKI_YOUHI
+                        .Cells(intRowIdx, enmCol.AutoDebitRequired).Value = Me.m_tokskData(intRowIdx).JIDO_HIKI_YOUHI
                         .Cells(intRowIdx, enmCol.JidoHikiKozaFl).Value = Me.m_tokskData(intRowIdx).JIDO_HIKI_KOZA_FL
-                        .Cells(intRowIdx, enmCol.JidoHikiKozaFlNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(intRowIdx).JIDO_HIKI_KOZA_FL)
+                        .Cells(intRowIdx, enmCol.AutoDebitAccountFlagName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoHikiKozaFl, Me.m_tokskData(intRowIdx).JIDO_HIKI_KOZA_FL)
                         .Cells(intRowIdx, enmCol.JidoBankCd).Text = Me.m_tokskData(intRowIdx).JIDO_BANK_CD.Trim
                         .Cells(intRowIdx, enmCol.JidoBankNm).Text = Me.m_tokskData(intRowIdx).JIDO_BANK_NM.Trim
                         .Cells(intRowIdx, enmCol.JidoSitenCd).Text = Me.m_tokskData(intRowIdx).JIDO_SITEN_CD.Trim
@@ -350,15 +350,15 @@ Partial Public Class CustomerEntryForm
                         .Cells(intRowIdx, enmCol.JidoKozaSyuNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listJidoKozaSyu, Me.m_tokskData(intRowIdx).JIDO_KOZA_SYU)
                         .Cells(intRowIdx, enmCol.JidoKozaNo).Text = Me.m_tokskData(intRowIdx).JIDO_KOZA_NO.Trim
                         .Cells(intRowIdx, enmCol.JidoMeigi).Text = Me.m_tokskData(intRowIdx).JIDO_MEIGI.Trim
-                        .Cells(intRowIdx, enmCol.YayoiHjo).Text = Me.m_tokskData(intRowIdx).YAYOI_HJO
+                        .Cells(intRowIdx, enmCol.YayoiSlip).Text = Me.m_tokskData(intRowIdx).YAYOI_HJO
                         .Cells(intRowIdx, enmCol.BugyoTorisk).Text = Trim(Me.m_tokskData(intRowIdx).BUGYO_TORISK)
                         .Cells(intRowIdx, enmCol.DaijinHjo).Text = Me.m_tokskData(intRowIdx).DAIJIN_HJO
                         .Cells(intRowIdx, enmCol.UsageType).Text = Me.m_tokskData(intRowIdx).SIYO_KBN
-                        .Cells(intRowIdx, enmCol.SiyoKbnNm).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSiyoKbn, Me.m_tokskData(intRowIdx).SIYO_KBN)
-                        .Cells(intRowIdx, enmCol.SeiqSimYm).Text = CreateSeiqSimString(Me.m_tokskData(intRowIdx).SEIQ_SIM_YMD, Me.m_tokskData(intRowIdx).SEIQ_FL)
-                        .Cells(intRowIdx, enmCol.SeiqKakuteiYmd).Text = CreateSeiqKakuteiString(Me.m_tokskData(intRowIdx).SEIQ_KAKUTEI_YMD)
-                        .Cells(intRowIdx, enmCol.TrkYmd).Text = Me.m_tokskData(intRowIdx).TRK_YMD
-                        .Cells(intRowIdx, enmCol.MntYmd).Text = Me.m_tokskData(intRowIdx).MNT_YMD
+                        .Cells(intRowIdx, enmCol.UsageTypeName).Text = MstDef.GetValListNm(MDL_M32_Main.m_listSiyoKbn, Me.m_tokskData(intRowIdx).SIYO_KBN)
+                        .Cells(intRowIdx, enmCol.SeiqSimYmd).Text = CreateSeiqSimString(Me.m_tokskData(intRowIdx).SEIQ_SIM_YMD, Me.m_tokskData(intRowIdx).SEIQ_FL)
+                        .Cells(intRowIdx, enmCol.BillingConfirmDate).Text = CreateSeiqKakuteiString(Me.m_tokskData(intRowIdx).SEIQ_KAKUTEI_YMD)
+                        .Cells(intRowIdx, enmCol.RegisterDate).Text = Me.m_tokskData(intRowIdx).TRK_YMD
+                        .Cells(intRowIdx, enmCol.MaintenanceDate).Text = Me.m_tokskData(intRowIdx).MNT_YMD
                         .Cells(intRowIdx, enmCol.Inpman).Text = Me.m_tokskData(intRowIdx).INPMAN
                         .Cells(intRowIdx, enmCol.Cnter).Value = Me.m_tokskData(intRowIdx).CNTER
                     Next
@@ -384,17 +384,17 @@ Partial Public Class CustomerEntryForm
             SetCurrentName(spdMaster.ActiveSheet.ActiveRowIndex)
 
             ' Showing the first unfrozen column at top-left resets the scroll position. The second
-            ' call then moves the active cell to DelFl with Nearest, so the view does not shift
+            ' call then moves the active cell to DelBtn with Nearest, so the view does not shift
             ' again.
             spdMaster.ActiveSheet.SetActiveCell(0, spdMaster.ActiveSheet.FrozenColumnCount)
             spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)
 
-            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelFl)
+            spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)
             spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
-            ShowEditor(0, enmCol.DelFl)
+            ShowEditor(0, enmCol.DelBtn)
 
-            ShowSetumei(0, enmCol.DelFl)
+            ShowSetumei(0, enmCol.DelBtn)
 
             '表示完了モードへ移行
             SubChangeMode(MyMode.ItiranInit)

@@ -744,7 +744,7 @@ Partial Public Class CustomerEntryForm
                                     End Select
 
 
-                                    Dim lstKai As New List(Of CollectionRepository.gtypKaisyu)
+                                    Dim lstKai As New List(Of CLS_M23_Kaisyu.gtypKaisyu)
                                     intResult = m_clsKaisyu.GetKaisyu(lstKai, strErrMsg, .Cells(intIdxRow, intCol).Text.Trim, 0D)
                                     ' Any nonzero result from GetKaisyu is reported with this
                                     ' fixed message, replacing the one it returned.

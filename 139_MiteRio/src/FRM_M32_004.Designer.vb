@@ -92,7 +92,7 @@ Partial Class FRM_M32_004
         Me.txtNewTokskCd.orgNeedKeyDownSansyo = True
         Me.txtNewTokskCd.orgNeedValidCheck = False
         Me.txtNewTokskCd.orgNeedZaikoYou = False
-        Me.txtNewTokskCd.orgSiyoFlg = Global.FK02.FK02Siyokbn.SiyoAll
+        Me.txtNewTokskCd.orgSiyoFlg = MiteRio.FK02.FK02Siyokbn.SiyoAll
         Me.txtNewTokskCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtNewTokskCd.Size = New System.Drawing.Size(129, 19)
         Me.txtNewTokskCd.TabIndex = 0

@@ -91,7 +91,7 @@ Public Module FK04
                                         Optional ByVal PI_Col As Integer = 0)
         Dim cbo As GcComboBox = TryCast(PI_Cbo, GcComboBox)
         If cbo Is Nothing Then Exit Sub
-        Dim key As String = If(PI_Value Is Nothing, "", PI_Value.ToString)
+        Dim key As String = If(PI_Value Is Nothing, "", If(TypeOf PI_Value Is [Enum], Convert.ToInt64(PI_Value).ToString, PI_Value.ToString))   '列挙値はその数値で比べる
         If PI_Trim Then key = key.Trim
         For i As Integer = 0 To cbo.Items.Count - 1
             Dim item As ListItem = cbo.Items(i)
