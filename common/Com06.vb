@@ -157,6 +157,9 @@ Public Module Com06
             Case DATESTR_TYPE.SLASH_YMD
                 Return Date.ParseExact(t, New String() {"yyyy/MM/dd", "yyyy/M/d"}, m_inv, DateTimeStyles.None)
             Case Else
+                ' a date and time ("yyyy/MM/dd HH:mm:ss" from GetSvrTime) keeps its time
+                Dim dtTime As Date
+                If Date.TryParseExact(t, New String() {"yyyy/MM/dd HH:mm:ss", "yyyyMMddHHmmss"}, m_inv, DateTimeStyles.None, dtTime) Then Return dtTime
                 Return Date.ParseExact(DigitsOf(t), "yyyyMMdd", m_inv)
         End Select
     End Function

@@ -96,18 +96,18 @@ Partial Module JournalExportModule
             sSql = sSql & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the SQL literal stays intact.
             sSql = sSql & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
-            sSql = sSql & "   YSM.TENKI_KBN = " & genmTenkiKbn.gensen & ") "
+            sSql = sSql & "   YSM.TENKI_KBN = " & genmTenkiKbn.Gokei & ") "
 
             sSql = sSql & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             sSql = sSql & "  (SW.KAZEI_CD = M01H.KAZEI ) "
 
             sSql = sSql & "WHERE "
-            sSql = sSql & " SW.KEIJO_FL = " & genmKeijoFl.syori & " AND "
-            sSql = sSql & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.allocation & ", " & FKDef.genmTaxProcFl.main & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ari & ") AND "
+            sSql = sSql & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
+            sSql = sSql & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki Then
-                sSql = sSql & " SW.DATA_KBN <> " & genmDataKbn.gensen & " "
+                sSql = sSql & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSql = sSql & " SW.DATA_KBN = " & genmDataKbn.gensen & " "
+                sSql = sSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             sSql = sSql & "GROUP BY "
 
@@ -196,15 +196,15 @@ Partial Module JournalExportModule
                     blnNewKey = True
                     TmpGrpKey.DATA_NO = 0
                     TmpGrpKey.DEN_NO = C_DEN_NO_TOTAL
-                    If g_nSyutuKjn = genmSyutuKjn.gensenToki Then
-                        ' A period-end run dates the total line with the end date. Otherwise
+                    If g_nSyutuKjn = genmSyutuKjn.Den Then
+                        ' A voucher-date run dates the total line with the end date. Otherwise
                         ' it uses the day form of the start date.
                         TmpGrpKey.DEN_YMD = VoucherDateTo.Trim()
                     Else
                         TmpGrpKey.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim())
                     End If
                     TmpGrpKey.TORISK_CD = ""
-                    TmpGrpKey.TAX_PROC_FL = FKDef.genmTaxProcFl.none
+                    TmpGrpKey.TAX_PROC_FL = CType(-1, FKDef.genmTaxProcFl)
                     TmpGrpKey.TORISK_YAYOI_HJO = ""
                     TmpGrpKey.BUKA_YAYOI_BMN = CStr(dsTmp.Tables(0).Rows(i).Item("M28_YAYOI_BMN")).Trim()
 
@@ -292,7 +292,7 @@ Partial Module JournalExportModule
 
                     .TEKIYOU = CStr(dsTmp.Tables(0).Rows(i).Item("C81_TEKIYOU")).Trim()
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.gensenToki Then
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then
                             ' An empty description falls back to the last four characters of
                             ' each date plus the voucher-type name.
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(dsTmp.Tables(0).Rows(i).Item("DENKU_RM")).Trim()

@@ -212,9 +212,9 @@ Partial Module JournalExportModule
                     kGrp.DATA_NO = 0
                     kGrp.DEN_NO = C_DEN_NO_TOTAL
 
-                    ' For the voucher-number receipt mode the entry date is the To date; otherwise
+                    ' For a voucher-date run the entry date is the To date; otherwise
                     ' the From date is passed through Com06_99toDD.
-                    If g_nSyutuKjn = genmSyutuKjn.KJN_DENNO_NYUKIN Then
+                    If g_nSyutuKjn = genmSyutuKjn.Den Then
                         kGrp.DEN_YMD = VoucherDateTo.Trim()
                     Else
                         kGrp.DEN_YMD = Com06_99toDD(VoucherDateFrom.Trim())
@@ -354,7 +354,7 @@ Partial Module JournalExportModule
                     ' The default description uses the last four characters of each date string,
                     ' followed by the customer code and sub-account.
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.KJN_DENNO_NYUKIN Then
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & Trim(kGrp.TORISK_CD) & " " & Trim(kGrp.TORISK_YAYOI_HJO)
                         Else
                             .TEKIYOU = Right(VoucherDateFrom, 4) & " " & Trim(kGrp.TORISK_CD) & " " & Trim(kGrp.TORISK_YAYOI_HJO)

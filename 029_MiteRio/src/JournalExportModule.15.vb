@@ -133,23 +133,23 @@ Partial Module JournalExportModule
             ' Doubling quotes keeps a company code containing an apostrophe from breaking the
             ' literal.
             strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "
-            ' Posting rules are always taken from the debit-side rows of the rule table.
-            strSQL = strSQL & "   YSM.TENKI_KBN = " & FKDef.genmTenkiKbn.cnKari & ") "
+            ' Posting rules are taken from the slip-by-slip (伝票) rows of the rule table.
+            strSQL = strSQL & "   YSM.TENKI_KBN = " & genmTenkiKbn.Denpyo & ") "
             '231208 M01_KAZEI_HD結合
             strSQL = strSQL & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             strSQL = strSQL & "  (SW.KAZEI_CD = M01H.KAZEI ) "
 
             strSQL = strSQL & "WHERE "
             '計上フラグ = 1
-            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKglOnOff.cnON & " AND "
-            '仮払/仮払か借入金の場合で消費税額がゼロ以外、または課税伝票フラグあり
-            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.cnKaribarai_Karibarai & ", " & FKDef.genmTaxProcFl.cnKaribarai_Kariire & ") AND  " & _
-                "SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.cnZeidenFl_On & ") AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
+            '税処理フラグ = 伝票外税/伝票明細外税 かつ 消費税額ゼロ の税ラインは対象外
+            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND  " & _
+                "SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             'データ区分
             If PI_IsAkaTenki = True Then
-                strSQL = strSQL & " SW.DATA_KBN <> " & FKDef.genmSirDataKbn.cnKari & " "
+                strSQL = strSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmSirDataKbn.cnKari & " "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             ' Must list every non-aggregated column selected above, or the query fails. Add any

@@ -61,7 +61,7 @@ Partial Module JournalExportModule
             sARG1 = sARG1 + " SW.DEN_YMD, "                      '計上日付
 
             '   借方部門
-            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sARG1 = sARG1 + " SW.M28_YAYOI_BMN, "                '弥生部門
             Else
                 ' The constant column keeps M28_YAYOI_BMN in the result so the loop can read it in
@@ -154,7 +154,7 @@ Partial Module JournalExportModule
             sARG1 += "GROUP BY "
             sARG1 = sARG1 + " SW.DEN_YMD, "                      '計上日付
 
-            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 sARG1 = sARG1 + " SW.M28_YAYOI_BMN, "                '弥生部門
             End If
 
@@ -201,7 +201,7 @@ Partial Module JournalExportModule
             ' Groups whose four debit and credit amounts are all zero produce no journal row.
             sARG1 = sARG1 + " NOT (WK.KARI_GAK = 0 AND WK.KARI_ZEI = 0 AND WK.KASI_GAK = 0 AND WK.KASI_ZEI = 0) "
             sARG1 = sARG1 + "ORDER BY "
-            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 ' The ordering by date, then department, must match the group key checked in the
                 ' loop. Rows of one group have to be contiguous, or a group is split and the first
                 ' and last flags land on the wrong rows.
@@ -334,7 +334,7 @@ Partial Module JournalExportModule
                     End If
 
                     '運用によって借方部門が異なるため以下参照
-                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(MyRow.Item("C81_KARI_BMN_FL")) = 1 Then    '借方部門フラグ ( C81_KARI_BMN_FL )=1
                             ' With the flag set, the department comes from the group key, i.e. the
                             ' row's own trimmed department. Otherwise the fixed name from C81 is
@@ -358,7 +358,7 @@ Partial Module JournalExportModule
                     End If
                     .KASI_KMK = CStr(MyRow.Item("KASI_KMK")).Trim    '相手科目(貸方科目)
                     .KASI_HJO = ""
-                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Enabled Then
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(MyRow.Item("C81_KASI_BMN_FL")) = 1 Then    '貸方部門フラグ ( C81_KASI_BMN_FL )=1
                             .KASI_BMN = Trim(typKey.BUKA_YAYOI_BMN)            '貸方部門
                         Else

@@ -121,21 +121,21 @@ Partial Module JournalExportModule
             strSQL = strSQL & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays closed.
             strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL = strSQL & "   YSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Sir & ") "
+            strSQL = strSQL & "   YSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
 
             strSQL = strSQL & " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             strSQL = strSQL & "  (SW.KAZEI_CD = M01H.KAZEI ) "
 
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Mi & " AND "
-            ' Rows with normal or Nuki tax handling, zero tax and a normal ZEIDEN_FL are left out
+            strSQL = strSQL & " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
+            ' Rows with DenSoto or DenMeisaiSoto tax handling, zero tax and a tax line ZEIDEN_FL are left out
             ' before summing.
-            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.Nomal & ", " & FKDef.genmTaxProcFl.Nuki & ") AND " & _
-                                    " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Nomal & ") AND "
+            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND " & _
+                                    " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki = True Then
-                strSQL = strSQL & " SW.DATA_KBN <> " & FKDef.genmKessanKbn.YoyouKessan & " "
+                strSQL = strSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL = strSQL & " SW.DATA_KBN = " & FKDef.genmKessanKbn.YoyouKessan & " "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
 
@@ -240,10 +240,10 @@ Partial Module JournalExportModule
                     bBreak = True
                     'typGrpKey退避 ---
                     typGrpKeyT.DATA_NO = 0
-                    ' The voucher date is the period end in month mode; otherwise Com06_99toDD is
+                    ' The voucher date is the period end in voucher-date mode; otherwise Com06_99toDD is
                     ' applied to the period start.
                     typGrpKeyT.DEN_NO = C_DEN_NO_TOTAL
-                    If g_nSyutuKjn = genmSyutuKjn.Tuki Then
+                    If g_nSyutuKjn = genmSyutuKjn.Den Then
                         typGrpKeyT.DEN_YMD = VoucherDateTo.Trim
                     Else
                         typGrpKeyT.DEN_YMD = Com06_99toDD(VoucherDateFrom.Trim)
@@ -362,7 +362,7 @@ Partial Module JournalExportModule
                     ' separated by spaces.
                     If .TEKIYOU = "" Then
 
-                        If g_nSyutuKjn = genmSyutuKjn.Tuki Then		'月指定出力の場合
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then		'伝票日付指定の場合
                             .TEKIYOU = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) _
                                        & " " & Trim(typGrpKeyT.TORISK_CD) & " " & Trim(typGrpKeyT.TORISK_YAYOI_HJO)
                         Else

@@ -233,9 +233,9 @@ Partial Module JournalExportModule
                     ' value here.
                     rowSirGrp.DATA_NO = 0
                     rowSirGrp.DEN_NO = C_DEN_NO_TOTAL
-                    ' End-of-period output uses the To date as stored. Any other output timing
+                    ' Voucher-date output uses the To date as stored. Any other output timing
                     ' converts the From date.
-                    If g_nSyutuKjn = genmSyutuKjn.EndOut Then
+                    If g_nSyutuKjn = genmSyutuKjn.Den Then
                         rowSirGrp.DEN_YMD = CStr(VoucherDateTo).Trim
                     Else
                         rowSirGrp.DEN_YMD = Com06.Com06_99toDD(CStr(VoucherDateFrom).Trim)        '計上
@@ -335,7 +335,7 @@ Partial Module JournalExportModule
 
                     .TEKIYOU = CStr(drRow("C81_TEKIYOU")).Trim
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.EndOut Then
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then
                             ' Each date contributes only its last four characters to the default
                             ' description.
                             .TEKIYOU = Right(CStr(VoucherDateFrom), 4) & "～" & Right(CStr(VoucherDateTo), 4) & " " & CStr(drRow("DENKU_RM")).Trim

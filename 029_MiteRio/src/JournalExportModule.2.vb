@@ -164,16 +164,16 @@ Partial Module JournalExportModule
             ' Example: all four kinds on with red/black for unoutput slips gives PbrMax 1200. The
             ' same kinds in any other case give 400. With no kind on it stays 0.
             w_intPbrVal = 0
-            If g_nUriTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
-            If g_nNykTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
-            If g_nSirTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
-            If g_nShaTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
             With m_Step_MakeWk
@@ -188,10 +188,10 @@ Partial Module JournalExportModule
             ' Only sales and purchases count toward the amount step, 500 each, and receipts and
             ' payments add nothing. Example: all four kinds on gives 1000. Only receipts and
             ' payments on gives 0.
-            If g_nUriTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + 500
             End If
-            If g_nSirTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + 500
             End If
             With m_Step_SetKin
@@ -211,16 +211,16 @@ Partial Module JournalExportModule
                 w_intMax = 100
             End If
             w_intPbrVal = 0
-            If g_nUriTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
-            If g_nNykTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
-            If g_nSirTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
-            If g_nShaTenkiKbn <> genmTenkiKbn.Nashi Then
+            If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                 w_intPbrVal = w_intPbrVal + w_intMax
             End If
             With m_Step_ReadWk
@@ -238,25 +238,25 @@ Partial Module JournalExportModule
             ' red/black gives 100 + 400 + 600 = 1100. Any other output mode gives 100.
             If g_nOutKbn = genmOutKbn.Mi Then
                 ' 未出力の場合に作成
-                If g_nUriTenkiKbn <> genmTenkiKbn.Nashi Then
+                If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                     w_intPbrVal = w_intPbrVal + 100
                     If gunyAKAKUROTENKI_KBN = genmAkakuroTenkiKbn.Ari Then
                         w_intPbrVal = w_intPbrVal + 200
                     End If
                 End If
-                If g_nNykTenkiKbn <> genmTenkiKbn.Nashi Then
+                If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                     w_intPbrVal = w_intPbrVal + 100
                     If gunyAKAKUROTENKI_KBN = genmAkakuroTenkiKbn.Ari Then
                         w_intPbrVal = w_intPbrVal + 100
                     End If
                 End If
-                If g_nSirTenkiKbn <> genmTenkiKbn.Nashi Then
+                If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                     w_intPbrVal = w_intPbrVal + 100
                     If gunyAKAKUROTENKI_KBN = genmAkakuroTenkiKbn.Ari Then
                         w_intPbrVal = w_intPbrVal + 200
                     End If
                 End If
-                If g_nShaTenkiKbn <> genmTenkiKbn.Nashi Then
+                If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                     w_intPbrVal = w_intPbrVal + 100
                     If gunyAKAKUROTENKI_KBN = genmAkakuroTenkiKbn.Ari Then
                         w_intPbrVal = w_intPbrVal + 100

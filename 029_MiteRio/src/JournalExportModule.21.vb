@@ -201,9 +201,9 @@ Partial Module JournalExportModule
 
                     cGrpKey.DATA_NO = 0
                     cGrpKey.DEN_NO = C_DEN_NO_TOTAL
-                    ' The voucher date is the period end in KAMOT_KJN mode and is derived from the
+                    ' The voucher date is the period end in voucher-date mode and is derived from the
                     ' period start otherwise. The tax-rate lookup below uses the same date.
-                    If g_nSyutuKjn = genmSyutuKjn.KAMOT_KJN Then '20150317 明細障害対応 add start
+                    If g_nSyutuKjn = genmSyutuKjn.Den Then '20150317 明細障害対応 add start
                         cGrpKey.DEN_YMD = VoucherDateTo.Trim
                     Else
                         cGrpKey.DEN_YMD = Com06_99toDD(VoucherDateFrom.Trim)
@@ -330,7 +330,7 @@ Partial Module JournalExportModule
                     .KASI_ZEI = CDec(drData.Item("ZEI"))
                     .TEKIYOU = CStr(drData.Item("C81_TEKIYOU")).Trim
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.KAMOT_KJN Then
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then
                             ' This default summary is used only when C81_TEKIYOU is blank. It
                             ' takes the last four characters of each period date, then the
                             ' supplier code and sub-account.

@@ -439,7 +439,7 @@ Partial Module JournalExportModule
             ReDim g_SiwakeByKessan(0)
 
             '売上
-            If g_nUriTenkiKbn <> genmTenkiKbn.NashiAri Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_UriSiwake.Length - 1
                     ' If a closing date cannot be computed, the whole split stops. Groups
                     ' filled up to this row are left in g_SiwakeByKessan.
@@ -463,7 +463,7 @@ Partial Module JournalExportModule
             End If
 
             '入金
-            If g_nNykTenkiKbn <> genmTenkiKbn.NashiAri Then
+            If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_NykSiwake.Length - 1
                     If FK01.FK01_CalcKessanYmd(g_NykSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_NykSiwake(i).DENPYO_YMD & "）"
@@ -483,7 +483,7 @@ Partial Module JournalExportModule
             End If
 
             '仕入
-            If g_nSirTenkiKbn <> genmTenkiKbn.NashiAri Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_SirSiwake.Length - 1
                     If FK01.FK01_CalcKessanYmd(g_SirSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_SirSiwake(i).DENPYO_YMD & "）"
@@ -503,7 +503,7 @@ Partial Module JournalExportModule
             End If
 
             '仮払仮受 2015/01/09
-            If g_nShaTenkiKbn <> genmTenkiKbn.NashiAri Then
+            If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                 For i As Integer = 1 To g_ShaSiwake.Length - 1
                     If FK01.FK01_CalcKessanYmd(g_ShaSiwake(i).DENPYO_YMD, sKessanYmd) <> C_OK Then
                         PO_ErrMsg = "決算年月日を算出できませんでした。（伝票日付＝" & g_ShaSiwake(i).DENPYO_YMD & "）"
@@ -638,7 +638,7 @@ Partial Module JournalExportModule
             ' matching journal work row, and increments CNTER on each.
             sSql = sSql & "UPDATE D11_URI_HD "
             sSql = sSql & "SET "
-            sSql = sSql & " TENSO_FL = " & CInt(FKCom.Tensofl.TensoZumi) & ", "
+            sSql = sSql & " TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & ", "
             sSql = sSql & " CNTER = CNTER + 1 "
             sSql = sSql & "FROM "
             sSql = sSql & " D11_URI_HD AS UH "
@@ -649,11 +649,11 @@ Partial Module JournalExportModule
             sSql = sSql & "   UH.DATA_NO = SW.DATA_NO AND "
             sSql = sSql & "   UH.MNT_YMD = SW.MNT_YMD) "
             sSql = sSql & "WHERE"
-            sSql = sSql & " SW.DATA_KBN = " & CInt(FKCom.Siwakedatakbn.Siwake) & " AND "
+            sSql = sSql & " SW.DATA_KBN = " & CInt(enmDataKbn.Real) & " AND "
             sSql = sSql & " SW.TENSO_FL IN (" &
-                            CInt(FKCom.Tensofl.Toroku) & ", " &
+                            CInt(FKDef.genmTensoFl.Mi) & ", " &
                             2 & ") AND "
-            sSql = sSql & " SW.KEIJO_FL = " & CInt(FKCom.Datasakuseikbn.SiwakeFuka) & " AND "
+            sSql = sSql & " SW.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND "
             sSql = sSql & " UH.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
 
             ErrCode = FK01.gcnnMain.RunSql(sSql, 0)

@@ -674,7 +674,7 @@ Partial Module JournalExportModule
             sSql = sSql & " " & CInt(g_nOutKbn) & ", "                  '   3:出力先
             sSql = sSql & " " & CInt(g_nSyutuKjn) & ", "                '   4:出力期間
             ' Period mode stores both start and end dates exactly as held in the module variables.
-            If g_nSyutuKjn = genmSyutuKjn.eDATE Then                    '   4:出力期間(0:期間指定,1:回数指定)
+            If g_nSyutuKjn = genmSyutuKjn.Den Then                    '   4:出力期間(0:期間指定,1:回数指定)
                 sSql = sSql & " '" & Replace(VoucherDateFrom, "'", "''") & "', "    '   5:期間　開始
                 sSql = sSql & " '" & Replace(VoucherDateTo, "'", "''") & "', "      '   6:期間　終了
             Else

@@ -678,7 +678,7 @@ Partial Module JournalExportModule
             ' Every condition appended here ends in "AND ", and the company condition comes last
             ' without one. A new condition must follow the same pattern and go before the company
             ' condition.
-            If g_nSyutuKjn = genmSyutuKjn.Hiduke Then
+            If g_nSyutuKjn = genmSyutuKjn.Den Then
                 ' VoucherDateFrom and VoucherDateTo must be set, even to "", before this runs.
                 ' Trim on Nothing throws, and the error is reported as -255.
                 If VoucherDateFrom.Trim <> "" Then

@@ -291,7 +291,7 @@ Partial Module JournalExportModule
             End If
             ' Either date bound may be blank, and both blank means no date filter. In closing-day
             ' mode only VoucherDateFrom counts.
-            If g_nSyutuKjn = genmSyutuKjn.DenYmd Then
+            If g_nSyutuKjn = genmSyutuKjn.Den Then
                 If VoucherDateFrom.Trim() <> "" Then
                     sSql &= " NH.DEN_YMD >= '" & Replace(VoucherDateFrom, "'", "''") & "' AND "
                 End If

@@ -112,18 +112,18 @@ Partial Module JournalExportModule
             strSQL &= "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the literal stays closed.
             strSQL &= "   YSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL &= "   YSM.TENKI_KBN = " & genmTenkiKbn.Tenki_Uri_2 & ") "
+            strSQL &= "   YSM.TENKI_KBN = " & genmTenkiKbn.DayGrp & ") "
             strSQL &= " LEFT JOIN M01_KAZEI_HD AS M01H ON "
             strSQL &= "  (SW.KAZEI_CD = M01H.KAZEI ) "
             strSQL &= "WHERE "
-            strSQL &= " SW.KEIJO_FL = " & genmKeijoFl.Ari & " AND "
-            ' Rows that are tax slips with a tax processing flag of Ari or Ari_Rev are left out of
+            strSQL &= " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
+            ' Rows that are tax slips with a tax processing flag of DenSoto or DenMeisaiSoto are left out of
             ' the totals.
-            strSQL &= " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.Ari & ", " & genmTaxProcFl.Ari_Rev & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.Ari & ") AND "
+            strSQL &= " NOT (SW.TAX_PROC_FL IN ( " & genmTaxProcFl.DenSoto & ", " & genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki = True Then
-                strSQL &= " SW.DATA_KBN <> " & genmDataKbn.Kuro & " "
+                strSQL &= " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL &= " SW.DATA_KBN = " & genmDataKbn.Kuro & " "
+                strSQL &= " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             strSQL &= "GROUP BY "
             strSQL &= " SW.DEN_YMD, "

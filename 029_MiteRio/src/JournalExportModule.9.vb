@@ -124,20 +124,20 @@ Partial Module JournalExportModule
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' string literal.
             sbSQL.Append("   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND ")
-            sbSQL.Append("   YSM.TENKI_KBN = " & genmTenkiKbn.eTori & ") ")
+            sbSQL.Append("   YSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") ")
             sbSQL.Append(" LEFT JOIN M01_KAZEI_HD AS M01H ON ")
             sbSQL.Append("  (SW.KAZEI_CD = M01H.KAZEI ) ")
 
             sbSQL.Append("WHERE ")
-            sbSQL.Append(" SW.KEIJO_FL = " & genmKeijoFl.eTori & " AND ")
-            sbSQL.Append(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.eUtiwakeLosGain & ", " & FKDef.genmTaxProcFl.eUtiwakeGainLos & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.eTori & ") AND ")
+            sbSQL.Append(" SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND ")
+            sbSQL.Append(" NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND ")
 
             ' A red reversal reads only rows whose data class is not normal; the normal run reads
             ' only normal rows.
             If PI_IsAkaTenki = True Then
-                sbSQL.Append(" SW.DATA_KBN <> " & FKCom.genmDataKbnPK.eNormalPK & " ")
+                sbSQL.Append(" SW.DATA_KBN <> " & enmDataKbn.Real & " ")
             Else
-                sbSQL.Append(" SW.DATA_KBN = " & FKCom.genmDataKbnPK.eNormalPK & " ")
+                sbSQL.Append(" SW.DATA_KBN = " & enmDataKbn.Real & " ")
             End If
 
             sbSQL.Append("GROUP BY ")
@@ -223,7 +223,7 @@ Partial Module JournalExportModule
             ' Dummy key values that differ from any trimmed customer code, so the first row always
             ' opens a new group.
             wkToriskGrp.TORISK_CD = "*---Dummy---*"
-            wkToriskGrp.TAX_PROC_FL = FKDef.genmTaxProcFl.eNeedNon
+            wkToriskGrp.TAX_PROC_FL = CType(-1, FKDef.genmTaxProcFl)
             wkToriskGrp.BUKA_YAYOI_BMN = "*---Dummy---*"
             intCntMissData = 0
             wkIsFirstDataOfToriskGrp = False
@@ -241,9 +241,9 @@ Partial Module JournalExportModule
 
                     wkToriskGrp.DATA_NO = 0
                     wkToriskGrp.DEN_NO = C_DEN_NO_TOTAL
-                    ' The term setting dates every line with the end date; otherwise the start
+                    ' A voucher-date run dates every line with the end date; otherwise the start
                     ' date is passed through Com06_99toDD.
-                    If g_nSyutuKjn = genmSyutuKjn.eKigen Then
+                    If g_nSyutuKjn = genmSyutuKjn.Den Then
                         wkToriskGrp.DEN_YMD = VoucherDateTo.Trim
                     Else
                         wkToriskGrp.DEN_YMD = Com06.Com06_99toDD(VoucherDateFrom.Trim)
@@ -355,7 +355,7 @@ Partial Module JournalExportModule
                     ' An empty description is built from the last four characters of each date
                     ' string, the customer code and the customer sub-account.
                     If .TEKIYOU = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.eKigen Then
+                        If g_nSyutuKjn = genmSyutuKjn.Den Then
                             .TEKIYOU = Microsoft.VisualBasic.Right(VoucherDateFrom, 4) & "～" & Microsoft.VisualBasic.Right(VoucherDateTo, 4) & " " & Trim(wkToriskGrp.TORISK_CD) & " " & Trim(wkToriskGrp.TORISK_YAYOI_HJO)
                         Else
                             .TEKIYOU = Microsoft.VisualBasic.Right(Com06.Com06_99toDD(VoucherDateFrom), 4) & " " & Trim(wkToriskGrp.TORISK_CD) & " " & Trim(wkToriskGrp.TORISK_YAYOI_HJO)

@@ -105,18 +105,18 @@ Partial Module JournalWorkModule
             sSQL = sSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so they stay inside the SQL literal.
             sSQL = sSQL & "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            sSQL = sSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.UniqSim & ") "
+            sSQL = sSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
             sSQL = sSQL & "WHERE "
-            sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijoFl.Seikyu & " AND "
+            sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             ' Excludes rows whose tax processing is Hasei or SiireGo when ZEIDEN_FL is Nami.
             sSQL = sSQL & " NOT (SW.TAX_PROC_FL IN ( " & _
-                          genmTaxProcFl.Hasei & ", " & _
-                          genmTaxProcFl.SiireGo & _
-                          ") AND SW.ZEIDEN_FL = " & genmZeidenFl.Nami & ") AND "
+                          genmTaxProcFl.DenSoto & ", " & _
+                          genmTaxProcFl.DenMeisaiSoto & _
+                          ") AND SW.ZEIDEN_FL = " & genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki = True Then
-                sSQL = sSQL & " SW.DATA_KBN <> " & genmDataKbn.Kari & " "
+                sSQL = sSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSQL = sSQL & " SW.DATA_KBN = " & genmDataKbn.Kari & " "
+                sSQL = sSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             sSQL = sSQL & "GROUP BY "
             sSQL = sSQL & " SW.TOKSK_CD, "
@@ -166,7 +166,7 @@ Partial Module JournalWorkModule
 
             rsWk = New DataSet
             Err = gcnnMain.ExecuteAdapter(sSQL, rsWk, "")
-            If Err <> Com01Err.Noerr Then
+            If Err <> Com01Err.Ok Then
                 If Err = Com01Err.Inv Then
                     '読込レコード無し
                     ReadWkData_Uri_3_ToriskGrp = 15
@@ -182,7 +182,7 @@ Partial Module JournalWorkModule
             ReDim Preserve g_UriSiwake(iSiwakeIdx + rsWk.Tables(0).Rows.Count)
             '新取引先、キーブレイク
             typGrp.TORISK_CD = "*---Dummy---*"
-            typGrp.TAX_PROC_FL = genmTaxProcFl.Nothing
+            typGrp.TAX_PROC_FL = -1
             typGrp.BUKA_DAIJIN_BMN = "*---Dummy---*"
 
             iWk = 0
@@ -200,7 +200,7 @@ Partial Module JournalWorkModule
                     _journalSlipNo += 1
                     typGrp.VoucherNo = _journalSlipNo
 
-                    If g_nSyutuKjn = genmSyutuKjn.Hi Then
+                    If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                         '伝票作成区分が「日付指定」の時
                         typGrp.VoucherDate = VoucherDateTo.Trim
                     Else
@@ -234,7 +234,7 @@ Partial Module JournalWorkModule
                     .DENPYO_YMD = typGrp.VoucherDate
                     .DENPYO_NO = typGrp.VoucherNo
                     .KARI_KMK = drWk.Item("KARI_KMK")
-                    If CInt(drWk.Item("C84_KARI_HJO_FL")) = genmTaniFl.Gaisyo Then
+                    If CInt(drWk.Item("C84_KARI_HJO_FL")) = 1 Then
                         ' Right-aligns the code to width 4, so "12" becomes "  12". Longer codes
                         ' are not cut.
                         .KARI_HJO = typGrp.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
@@ -242,13 +242,13 @@ Partial Module JournalWorkModule
                         .KARI_HJO = drWk.Item("C84_KARI_HJO")
                     End If
                     .KARI_ZEI_KMK = drWk.Item("KARI_ZEI_KMK")
-                    If CInt(drWk.Item("KARI_ZEI_HJO_FL")) = genmTaniFl.Gaisyo Then
+                    If CInt(drWk.Item("KARI_ZEI_HJO_FL")) = 1 Then
                         .KARI_ZEI_HJO = .KARI_HJO
                     Else
                         .KARI_ZEI_HJO = Space(4)
                     End If
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        If CInt(drWk.Item("C84_KARI_BMN_FL")) = genmTaniFl.Gaisyo Then
+                        If CInt(drWk.Item("C84_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = typGrp.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
                             .KARI_BMN = drWk.Item("C84_KARI_BMN")
@@ -263,19 +263,19 @@ Partial Module JournalWorkModule
                     .KARI_ZEI = drWk.Item("KARI_ZEI")
                     .KARI_ZEI_FL = JournalTaxFlag.Exclude
                     .KASI_KMK = drWk.Item("KASI_KMK")
-                    If CInt(drWk.Item("C84_KASI_HJO_FL")) = genmTaniFl.Gaisyo Then
+                    If CInt(drWk.Item("C84_KASI_HJO_FL")) = 1 Then
                         .KASI_HJO = typGrp.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
                     Else
                         .KASI_HJO = drWk.Item("C84_KASI_HJO")
                     End If
                     .KASI_ZEI_KMK = drWk.Item("KASI_ZEI_KMK")
-                    If CInt(drWk.Item("KASI_ZEI_HJO_FL")) = genmTaniFl.Gaisyo Then
+                    If CInt(drWk.Item("KASI_ZEI_HJO_FL")) = 1 Then
                         .KASI_ZEI_HJO = .KASI_HJO
                     Else
                         .KASI_ZEI_HJO = Space(4)
                     End If
                     If gunySIWAKE_BMN = genmSiwakeBmn.Ari Then
-                        If CInt(drWk.Item("C84_KASI_BMN_FL")) = genmTaniFl.Gaisyo Then
+                        If CInt(drWk.Item("C84_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = typGrp.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
                             .KASI_BMN = drWk.Item("C84_KASI_BMN")
@@ -297,7 +297,7 @@ Partial Module JournalWorkModule
                     ' When the master has no summary text, one is built from the last four
                     ' characters of the date strings plus the customer code and sub-account.
                     If .Summary = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.Hi Then
+                        If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                             .Summary = Right(VoucherDateFrom, 4) & "～" &
                                        Right(VoucherDateTo, 4) & " " &
                                        Trim(typGrp.TORISK_CD) & " " & _

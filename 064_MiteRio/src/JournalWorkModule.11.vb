@@ -161,7 +161,7 @@ Partial Module JournalWorkModule
                     '******************************
                     '＊該当データ無し
                     '*****************************
-                    nRet = C01_SYORI_NOTFOUND
+                    nRet = 15
                     Exit Try
                 Else
                     '**********************************
@@ -350,7 +350,7 @@ Partial Module JournalWorkModule
 
             Next
 
-            nRet = C01_SUCCESS
+            nRet = 0
 
 
             '99.終了

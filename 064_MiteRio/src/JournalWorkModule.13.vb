@@ -110,15 +110,15 @@ Partial Module JournalWorkModule
       sSQL += "  (SW.DENKU_CD = DSM.DENKU_CD AND "
       ' Single quotes are doubled so the company code stays one SQL literal.
       sSQL += "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-      sSQL += "   DSM.TENKI_KBN = " & CStr(FKDef.genmTenkiKbn.Nyukin) & ") "
+      sSQL += "   DSM.TENKI_KBN = " & CStr(genmTenkiKbn.DayGrp) & ") "
       sSQL += "WHERE "
 
       ' Red-entry mode takes the rows whose DATA_KBN is not Syozoku and negates the sums. For
       ' example, a KIN total of 1200 is output as -1200.
       If PI_IsAkaTenki = True Then
-        sSQL += " SW.DATA_KBN <> " & CStr(FKDef.genmDataKbn.Syozoku) & " "
+        sSQL += " SW.DATA_KBN <> " & CStr(enmDataKbn.Real) & " "
       Else
-        sSQL += " SW.DATA_KBN = " & CStr(FKDef.genmDataKbn.Syozoku) & " "
+        sSQL += " SW.DATA_KBN = " & CStr(enmDataKbn.Real) & " "
       End If
 
       sSQL += "GROUP BY "
@@ -207,7 +207,7 @@ Partial Module JournalWorkModule
           End If
 
           'ワークの金額符号が"-"の場合、逆仕訳とする
-          If CInt(.Item("KNG_FUGO")) = CInt(FKDef.genmKingakuFugo.Minus) Then
+          If CInt(.Item("KNG_FUGO")) = -1 Then
             bGyakuSiwakeFlg = True
           Else
             bGyakuSiwakeFlg = False
@@ -223,7 +223,7 @@ Partial Module JournalWorkModule
           g_NykSiwake(nDataCnt).KARI_KMK = CStr(.Item("KARI_KMK"))
 
           '借方部費(科目補助)
-          If CInt(.Item("C84_KARI_HJO_FL")) = FKDef.genmHjoFl.Hjo Then
+          If CInt(.Item("C84_KARI_HJO_FL")) = 1 Then
             ' PadLeft right-aligns to four characters, so "12" becomes "  12". Longer values are
             ' not cut.
             g_NykSiwake(nDataCnt).KARI_HJO = CStr(.Item("M24_DAIJIN_HJO")).Trim.PadLeft(4)
@@ -239,7 +239,7 @@ Partial Module JournalWorkModule
 
           '借方部門
           If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
-            If CInt(.Item("C84_KARI_BMN_FL")) = FKDef.genmBmnFl.IwzBuka Then
+            If CInt(.Item("C84_KARI_BMN_FL")) = 1 Then
               ' Takes the department from the current voucher key. This applies only when
               ' department output is on.
               g_NykSiwake(nDataCnt).KARI_BMN = stPreKey.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
@@ -275,7 +275,7 @@ Partial Module JournalWorkModule
           g_NykSiwake(nDataCnt).KASI_KMK = CStr(.Item("KASI_KMK"))
 
           '貸方部費(科目補助)
-          If CInt(.Item("C84_KASI_HJO_FL")) = FKDef.genmHjoFl.Hjo Then
+          If CInt(.Item("C84_KASI_HJO_FL")) = 1 Then
             g_NykSiwake(nDataCnt).KASI_HJO = CStr(.Item("M24_DAIJIN_HJO")).Trim.PadLeft(4)
           Else
             g_NykSiwake(nDataCnt).KASI_HJO = Space(4)
@@ -287,7 +287,7 @@ Partial Module JournalWorkModule
 
           '貸方部門
           If gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
-            If CInt(.Item("C84_KASI_BMN_FL")) = FKDef.genmBmnFl.IwzBuka Then
+            If CInt(.Item("C84_KASI_BMN_FL")) = 1 Then
               g_NykSiwake(nDataCnt).KASI_BMN = stPreKey.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
             Else
               g_NykSiwake(nDataCnt).KASI_BMN = CStr(.Item("C84_KASI_BMN"))

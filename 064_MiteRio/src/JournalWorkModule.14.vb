@@ -103,9 +103,9 @@ Partial Module JournalWorkModule
 
             sSql = sSql & "WHERE "
             If (PI_IsAkaTenki = True) Then
-                sSql = sSql & " SW.DATA_KBN <> " & gumDataKbn.Data & " "
+                sSql = sSql & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSql = sSql & " SW.DATA_KBN = " & gumDataKbn.Data & " "
+                sSql = sSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
 
@@ -182,12 +182,12 @@ Partial Module JournalWorkModule
                     ' Both sides are trimmed, matching how the key is stored below.
                     If CStr(.Item("TOKSK_CD")).Trim() <> udtGrp.TORISK_CD OrElse
                         CStr(.Item("M28_DAIJIN_BMN")).Trim() <> udtGrp.BUKA_DAIJIN_BMN Then
-                        udtGrp.DATA_NO = gumDataNo.Data
+                        udtGrp.DATA_NO = 0
                         ' The slip number is module-level and not reset here, so numbering
                         ' continues across calls.
                         _journalSlipNo = _journalSlipNo + 1
                         udtGrp.VoucherNo = _journalSlipNo
-                        If g_nSyutuKjn = genmSyutuKjn.SimeBi Then
+                        If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                             udtGrp.VoucherDate = VoucherDateTo.Trim()
 
                         Else
@@ -307,7 +307,7 @@ Partial Module JournalWorkModule
                     ' With no summary text in the master, it is built from the last four
                     ' characters of the voucher date(s), the customer code and the sub-account.
                     If g_NykSiwake(nNewMax).Summary = "" Then
-                        If g_nSyutuKjn = genmSyutuKjn.SimeBi Then
+                        If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                             g_NykSiwake(nNewMax).Summary = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & Trim(udtGrp.TORISK_CD) & " " & Trim(udtGrp.TORISK_DAIJIN_HJO)
                         Else
                             g_NykSiwake(nNewMax).Summary = Right(VoucherDateFrom, 4) & " " & Trim(udtGrp.TORISK_CD) & " " & Trim(udtGrp.TORISK_DAIJIN_HJO)

@@ -93,12 +93,12 @@ Partial Module JournalWorkModule
             userSQL = userSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             ' Single quotes are doubled so the company code stays inside the SQL literal.
             userSQL = userSQL & "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            userSQL = userSQL & "   DSM.TENKI_KBN = " & CType(genmTenjiKbn.Nyuryoku, Integer).ToString & ") "
+            userSQL = userSQL & "   DSM.TENKI_KBN = " & CType(genmTenkiKbn.Total, Integer).ToString & ") "
             userSQL = userSQL & "WHERE "
             If PI_IsAkaTenki = True Then
-                userSQL = userSQL & " SW.DATA_KBN <> " & CType(gns_DataKbn.Miselect, Integer).ToString & " "
+                userSQL = userSQL & " SW.DATA_KBN <> " & CType(enmDataKbn.Real, Integer).ToString & " "
             Else
-                userSQL = userSQL & " SW.DATA_KBN = " & CType(gns_DataKbn.Miselect, Integer).ToString & " "
+                userSQL = userSQL & " SW.DATA_KBN = " & CType(enmDataKbn.Real, Integer).ToString & " "
             End If
 
             userSQL = userSQL & "GROUP BY "
@@ -182,7 +182,7 @@ Partial Module JournalWorkModule
 
                         grpKey.VoucherNo = _journalSlipNo
 
-                        If g_nSyutuKjn = genmSyutuKjn.Zentyou Then
+                        If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                             ' A whole-period extraction dates the voucher on the To date.
                             ' Otherwise the From date is converted by Com06_99toDD.
                             grpKey.VoucherDate = VoucherDateTo.Trim
@@ -302,7 +302,7 @@ Partial Module JournalWorkModule
                         ' 摘要
                         .Summary = CType(rsWkData.Tables(0).Rows(recCnt).Item("C84_TEKIYOU"), String).Trim
                         If .Summary = "" Then
-                            If g_nSyutuKjn = genmSyutuKjn.Zentyou Then
+                            If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                                 ' 抽出期間(月日～月日) と伝票区分名称
                                 .Summary = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CType(rsWkData.Tables(0).Rows(recCnt).Item("DENKU_RM"), String).Trim
                             Else

@@ -97,21 +97,21 @@ Partial Module JournalWorkModule
             ' Single quotes in the company code are doubled so the value stays one SQL string
             ' literal.
             strSQL += "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL += "   DSM.TENKI_KBN = " & FKDef.genmTenkiKbn.Siwake & ") "
+            strSQL += "   DSM.TENKI_KBN = " & genmTenkiKbn.Denpyo & ") "
 
             strSQL += "WHERE "
-            strSQL += " SW.KEIJO_FL = " & FKDef.genmKeijo.Keijo & " AND "
+            strSQL += " SW.KEIJO_FL = " & FKDef.genmKeijoFl.Sumi & " AND "
             ' Drops rows where the tax process is KariKasi or SotoZei, tax is zero and the tax is
             ' held per slip.
-            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.KariKasi & ", " & FKDef.genmTaxProcFl.SotoZei & ") AND " _
+            strSQL += " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND " _
                    & " SW.ZEI = 0 AND" _
-                   & " SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Denpyo & ") AND "
+                   & " SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
 
             'AkaFlg(1:赤ﾃﾞｰﾀ含む,0:含まない)
             If PI_IsAkaTenki Then
-                strSQL += " SW.DATA_KBN <> " & genmDataKbn.EigyoHimodkStr & " "
+                strSQL += " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL += " SW.DATA_KBN = " & genmDataKbn.EigyoHimodkStr & " "
+                strSQL += " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
 
             strSQL += "GROUP BY "
@@ -240,7 +240,7 @@ Partial Module JournalWorkModule
                         '消費税額入力サポート対応_20110809
                         If CStr(dtRow.Item("DENKU_CD")).Trim = "114" Then     '仕入値引返品軽減_20110914
                             .KARI_KMK = CStr(dtRow.Item("M52_KARI_KMK")).Trim
-                            If CInt(dtRow.Item("M52_KARI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
+                            If CInt(dtRow.Item("M52_KARI_HJO_FL")) = 1 Then
                                 .KARI_HJO = CStr(dtRow.Item("M52_KARI_HJO")).Trim
                             Else
                                 .KARI_HJO = ""
@@ -249,7 +249,7 @@ Partial Module JournalWorkModule
                             .KARI_ZEI_HJO = .KARI_HJO
                         Else
                             .KARI_KMK = CStr(dtRow.Item("KARI_KMK"))
-                            If CInt(dtRow.Item("C84_KARI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
+                            If CInt(dtRow.Item("C84_KARI_HJO_FL")) = 1 Then
                                 ' The supplier sub-code is trimmed and right-aligned to width 4,
                                 ' e.g. "12" becomes "  12".
                                 .KARI_HJO = GrpSave.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
@@ -257,14 +257,14 @@ Partial Module JournalWorkModule
                                 .KARI_HJO = dtRow.Item("C84_KARI_HJO")
                             End If
                             .KARI_ZEI_KMK = dtRow.Item("KARI_ZEI_KMK")
-                            If CInt(dtRow.Item("KARI_ZEI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
+                            If CInt(dtRow.Item("KARI_ZEI_HJO_FL")) = 1 Then
                                 .KARI_ZEI_HJO = .KARI_HJO
                             Else
                                 ' Four spaces mean there is no sub-code on the tax line.
                                 .KARI_ZEI_HJO = Space(4)
                             End If
                         End If
-                        If CInt(dtRow.Item("C84_KARI_BMN_FL")) = FKDef.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("C84_KARI_BMN_FL")) = 1 Then
                             .KARI_BMN = GrpSave.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
                             .KARI_BMN = dtRow.Item("C84_KARI_BMN")
@@ -278,18 +278,18 @@ Partial Module JournalWorkModule
                         .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, GrpSave.TAX_PROC_FL, CType(dtRow.Item("ZEIDEN_FL"), FKDef.genmZeidenFl), bGyakuSiwakeFlg)
 
                         .KASI_KMK = CStr(dtRow.Item("KASI_KMK"))
-                        If CInt(dtRow.Item("C84_KASI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("C84_KASI_HJO_FL")) = 1 Then
                             .KASI_HJO = GrpSave.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
                         Else
                             .KASI_HJO = dtRow.Item("C84_KASI_HJO")
                         End If
                         .KASI_ZEI_KMK = CStr(dtRow.Item("KASI_ZEI_KMK"))
-                        If CInt(dtRow.Item("KASI_ZEI_HJO_FL")) = FKDef.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("KASI_ZEI_HJO_FL")) = 1 Then
                             .KASI_ZEI_HJO = .KASI_HJO
                         Else
                             .KASI_ZEI_HJO = Space(4)
                         End If
-                        If CInt(dtRow.Item("C84_KASI_BMN_FL")) = FKDef.genmHojoFl.Ari Then
+                        If CInt(dtRow.Item("C84_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = GrpSave.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                         Else
                             .KASI_BMN = dtRow.Item("C84_KASI_BMN")

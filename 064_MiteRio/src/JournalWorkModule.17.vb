@@ -246,7 +246,7 @@ Partial Module JournalWorkModule
                         key.VoucherNo = _journalSlipNo  'DEN_NOは採番する 
                         key.VoucherDate = CStr(.Item("DEN_YMD")).Trim
                         key.TORISK_CD = ""
-                        key.TAX_PROC_FL = FKDef.genmTaxProcFl.Ico
+                        key.TAX_PROC_FL = -1
                         key.TORISK_DAIJIN_HJO = ""
                         key.BUKA_DAIJIN_BMN = CStr(.Item("M28_DAIJIN_BMN")).Trim 'ADD 2009/08/18
 
@@ -275,6 +275,7 @@ Partial Module JournalWorkModule
                     nDataCnt = nDataCnt + 1
                     nGetCnt += 1 '読込み行数
 
+                    Dim wkRow As DataRow = oraDB_ds.Tables(0).Rows.Item(i)
                     With g_SirSiwake(nDataCnt)
                         .DATA_NO = key.DATA_NO
                         .DENPYO_YMD = key.VoucherDate
@@ -282,13 +283,13 @@ Partial Module JournalWorkModule
                         '借方
                         'NO.2008020201　無記名定数対応 2024/10/28 CHANGE START
                         '大臣仕訳ワーク.M52_KARI_KMK設定必須化により, 以下の場合分けを上記処理に集約 ※最後の比較項目として追加.
-                        If CStr(.Item("DENKU_CD")).Trim = "114" Then
+                        If CStr(wkRow.Item("DENKU_CD")).Trim = "114" Then
                             'NO.2008020201　無記名定数対応 2024/10/28 CHANGE END
                             'ｺｰﾄﾞ定数から伝表作成した場合(消費税仕訳では無いケース)
-                            .KARI_KMK = CStr(.Item("M52_KARI_KMK")).Trim
+                            .KARI_KMK = CStr(wkRow.Item("M52_KARI_KMK")).Trim
 
-                            If CInt(.Item("M52_KARI_HJO_FL")) = 1 Then
-                                .KARI_HJO = CStr(.Item("M52_KARI_HJO")).Trim
+                            If CInt(wkRow.Item("M52_KARI_HJO_FL")) = 1 Then
+                                .KARI_HJO = CStr(wkRow.Item("M52_KARI_HJO")).Trim
                             Else
                                 .KARI_HJO = ""
                             End If
@@ -296,11 +297,11 @@ Partial Module JournalWorkModule
                             .KARI_ZEI_KMK = .KARI_KMK        'UPD 2009/09/18
                             .KARI_ZEI_HJO = .KARI_HJO
                         Else
-                            .KARI_KMK = CStr(.Item("KARI_KMK"))
+                            .KARI_KMK = CStr(wkRow.Item("KARI_KMK"))
                             .KARI_HJO = Space(4)
-                            .KARI_ZEI_KMK = CStr(.Item("KARI_ZEI_KMK"))
+                            .KARI_ZEI_KMK = CStr(wkRow.Item("KARI_ZEI_KMK"))
 
-                            If CInt(.Item("KARI_ZEI_HJO_FL")) = 1 Then
+                            If CInt(wkRow.Item("KARI_ZEI_HJO_FL")) = 1 Then
                                 .KARI_ZEI_HJO = .KARI_HJO
                             Else
                                 .KARI_ZEI_HJO = Space(4)
@@ -309,31 +310,31 @@ Partial Module JournalWorkModule
 
                         'UPD 2009/08/18 START
                         If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
-                            If CInt(.Item("C84_KARI_BMN_FL")) = 1 Then
+                            If CInt(wkRow.Item("C84_KARI_BMN_FL")) = 1 Then
                                 ' Flag 1 takes the group's department, right-aligned to 4
                                 ' characters. For example, "12" becomes "  12".
                                 .KARI_BMN = key.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                             Else
-                                .KARI_BMN = CStr(.Item("C84_KARI_BMN"))
+                                .KARI_BMN = CStr(wkRow.Item("C84_KARI_BMN"))
                             End If
                         Else
                             .KARI_BMN = Space(4)
                         End If
                         'UPD 2009/08/18 END
 
-                        .KARI_ZEIKBN = CStr(.Item("DAIJIN_ZEIKBN"))
-                        .KARI_GAK = CDec(.Item("KARI_GAK"))
-                        .KARI_ZEI = CDec(.Item("KARI_ZEI"))
+                        .KARI_ZEIKBN = CStr(wkRow.Item("DAIJIN_ZEIKBN"))
+                        .KARI_GAK = CDec(wkRow.Item("KARI_GAK"))
+                        .KARI_ZEI = CDec(wkRow.Item("KARI_ZEI"))
                         ' The tax flag is worked out before the sides are swapped below, so it
                         ' takes the reversal state as an argument.
-                        .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, key.TAX_PROC_FL, CType(CInt(.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), IsGyakuSiwake)
+                        .KARI_ZEI_FL = GetKariZeiFl(g_nSirTenkiKbn, key.TAX_PROC_FL, CType(CInt(wkRow.Item("ZEIDEN_FL")), FKDef.genmZeidenFl), IsGyakuSiwake)
 
                         '貸方
-                        .KASI_KMK = CStr(.Item("KASI_KMK"))
+                        .KASI_KMK = CStr(wkRow.Item("KASI_KMK"))
                         .KASI_HJO = Space(4)
-                        .KASI_ZEI_KMK = CStr(.Item("KASI_ZEI_KMK"))
+                        .KASI_ZEI_KMK = CStr(wkRow.Item("KASI_ZEI_KMK"))
 
-                        If CInt(.Item("KASI_ZEI_HJO_FL")) = 1 Then
+                        If CInt(wkRow.Item("KASI_ZEI_HJO_FL")) = 1 Then
                             .KASI_ZEI_HJO = .KASI_HJO
                         Else
                             .KASI_ZEI_HJO = Space(4)
@@ -341,10 +342,10 @@ Partial Module JournalWorkModule
 
                         'UPD 2009/08/18 START
                         If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
-                            If CInt(.Item("C84_KASI_BMN_FL")) = 1 Then
+                            If CInt(wkRow.Item("C84_KASI_BMN_FL")) = 1 Then
                                 .KASI_BMN = key.BUKA_DAIJIN_BMN.Trim.PadLeft(4)
                             Else
-                                .KASI_BMN = CStr(.Item("C84_KASI_BMN"))
+                                .KASI_BMN = CStr(wkRow.Item("C84_KASI_BMN"))
                             End If
                         Else
                             .KASI_BMN = Space(4)
@@ -352,16 +353,16 @@ Partial Module JournalWorkModule
                         'UPD 2009/08/18 END
 
                         .KASI_ZEIKBN = C_ZEIKBN_BLANK
-                        .KASI_GAK = CDec(.Item("KASI_GAK"))
-                        .KASI_ZEI = CDec(.Item("KASI_ZEI"))
+                        .KASI_GAK = CDec(wkRow.Item("KASI_GAK"))
+                        .KASI_ZEI = CDec(wkRow.Item("KASI_ZEI"))
                         .KASI_ZEI_FL = JournalTaxFlag.Exclude
 
-                        .Summary = CStr(.Item("C84_TEKIYOU")).Trim
+                        .Summary = CStr(wkRow.Item("C84_TEKIYOU")).Trim
                         ' A blank master summary is replaced by the voucher date with slashes
                         ' followed by DENKU_RM.
-                        If .Summary = "" Then .Summary = Com06.ToYMDFormat(key.VoucherDate, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(.Item("DENKU_RM")).Trim
-                        .FUSEN = CInt(.Item("C84_FUSEN"))
-                        .DENSI_BUNSYO = CStr(.Item("C84_DENSI_BUNSYO")).Trim
+                        If .Summary = "" Then .Summary = Com06.ToYMDFormat(key.VoucherDate, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & " " & CStr(wkRow.Item("DENKU_RM")).Trim
+                        .FUSEN = CInt(wkRow.Item("C84_FUSEN"))
+                        .DENSI_BUNSYO = CStr(wkRow.Item("C84_DENSI_BUNSYO")).Trim
                         .BillNo = ""
                         .TEG_SYUBETU = genmDjnTegSyubetu.None
                         .BillDate = ""

@@ -110,17 +110,17 @@ Partial Module JournalWorkModule
             sSQL = sSQL & "   DSM.KAISYA_CD = '" & FK01.gstrKaiCd & "' AND "
             ' Only this company's purchase-type master rows join, so a slip type with no master
             ' row is dropped.
-            sSQL = sSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.Sir & ") "
+            sSQL = sSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.Total & ") "
             sSQL = sSQL & "WHERE "
-            sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijoFl.OK & " AND "
+            sSQL = sSQL & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             ' Rows whose tax-processing flag is SomeKazei or KazeiPlusHikazei, with zero tax and a
             ' KeiyakuKazei voucher flag, are left out before summing.
-            sSQL = sSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.SomeKazei & ", " & FKDef.genmTaxProcFl.KazeiPlusHikazei & ") AND " &
-                " " & " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.KeiyakuKazei & ") AND "
+            sSQL = sSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND " &
+                " " & " SW.ZEI = 0 AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki = True Then
-                sSQL = sSQL & " SW.DATA_KBN <> " & genmDataKbn.Tujyo & " "
+                sSQL = sSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSQL = sSQL & " SW.DATA_KBN = " & genmDataKbn.Tujyo & " "
+                sSQL = sSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             sSQL = sSQL & "GROUP BY "
             If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
@@ -203,13 +203,13 @@ Partial Module JournalWorkModule
                     udtGrpKey.VoucherNo = _journalSlipNo
                     ' Month-basis extraction dates the slip with VoucherDateTo. Other bases use
                     ' the converted VoucherDateFrom.
-                    If g_nSyutuKjn = genmSyutuKjn.KjTuki Then
+                    If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                         udtGrpKey.VoucherDate = VoucherDateTo.Trim
                     Else
                         udtGrpKey.VoucherDate = Com06.Com06_99toDD(VoucherDateFrom.Trim)
                     End If
                     udtGrpKey.TORISK_CD = ""
-                    udtGrpKey.TAX_PROC_FL = FKDef.genmTaxProcFl.None
+                    udtGrpKey.TAX_PROC_FL = -1
                     udtGrpKey.TORISK_DAIJIN_HJO = ""
                     udtGrpKey.BUKA_DAIJIN_BMN = CStr(row("M28_DAIJIN_BMN")).Trim
                     nRow = 0
@@ -308,7 +308,7 @@ Partial Module JournalWorkModule
                     .Summary = CStr(row("C84_TEKIYOU")).Trim
                     If .Summary = "" Then
                         '摘要がない場合は期間と伝票区分名を設定
-                        If g_nSyutuKjn = genmSyutuKjn.KjTuki Then
+                        If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                             ' With no summary text, the last four characters of each period bound
                             ' are joined with "～", followed by the slip type name.
                             .Summary = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & CStr(row("DENKU_RM")).Trim

@@ -148,16 +148,16 @@ Partial Module JournalWorkModule
             ' without reds 400.
             nWkStep = 0
             '伝票区分
-            If g_nUriTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
-            If g_nNykTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
-            If g_nSirTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
-            If g_nShaTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
             With m_Step_MakeWk
@@ -171,10 +171,10 @@ Partial Module JournalWorkModule
             '「②売上、仕入の金額を設定」
             nWkStep = 0
             '伝票区分
-            If g_nUriTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + 500
             End If
-            If g_nSirTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + 500
             End If
             ' Only sales and purchases take part in this step, at 500 each, so PbrMax is 0, 500 or
@@ -197,16 +197,16 @@ Partial Module JournalWorkModule
             ' three enabled kinds with reds give 600.
             nWkStep = 0
             '伝票区分
-            If g_nUriTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
-            If g_nNykTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
-            If g_nSirTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
-            If g_nShaTenkiKbn <> genmTenkiKbn.Nai Then
+            If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                 nWkStep = nWkStep + nStepTime
             End If
             With m_Step_ReadWk
@@ -218,29 +218,29 @@ Partial Module JournalWorkModule
             '「④データ反映」
             nPbrMax = 100
             ' The base of 100 always applies, and per-kind additions apply only for output kind
-            ' Juku. Example with Juku, all four kinds and red/black transfer on: 100 + (100+200) +
+            ' Unissued. Example with Unissued, all four kinds and red/black transfer on: 100 + (100+200) +
             ' (100+100) + (100+200) + (100+100) = 1100. Any other output kind stays at 100.
-            If g_nOutKbn = genmOutKbn.Juku Then
+            If g_nOutKbn = genmOutKbn.Unissued Then
                 '伝票区分
-                If g_nUriTenkiKbn <> genmTenkiKbn.Nai Then
+                If g_nUriTenkiKbn <> genmTenkiKbn.None Then
                     nPbrMax = nPbrMax + 100
                     If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 200
                     End If
                 End If
-                If g_nNykTenkiKbn <> genmTenkiKbn.Nai Then
+                If g_nNykTenkiKbn <> genmTenkiKbn.None Then
                     nPbrMax = nPbrMax + 100
                     If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 100
                     End If
                 End If
-                If g_nSirTenkiKbn <> genmTenkiKbn.Nai Then
+                If g_nSirTenkiKbn <> genmTenkiKbn.None Then
                     nPbrMax = nPbrMax + 100
                     If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 200
                     End If
                 End If
-                If g_nShaTenkiKbn <> genmTenkiKbn.Nai Then
+                If g_nShaTenkiKbn <> genmTenkiKbn.None Then
                     nPbrMax = nPbrMax + 100
                     If gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                         nPbrMax = nPbrMax + 100
@@ -323,15 +323,15 @@ Partial Module JournalWorkModule
                 '------------------------------------------------------------
                 strSQL = ""
                 ' DISTINCT gives a data number with several work rows only one red pass. Only rows
-                ' that are history-not-deleted, untransferred and of data kind Ureage are picked.
+                ' that are current (LOG_FL Cur), TENSO_FL Henko and of data kind Real are picked.
                 strSQL = strSQL & "SELECT "
                 strSQL = strSQL & " DISTINCT SW.DATA_NO "
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " WF24_SIWAKE_URI AS SW "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SW.LOG_FL = " & Com01Def.LOG_FL.Rireki_NotDel & " AND "
-                strSQL = strSQL & " SW.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
-                strSQL = strSQL & " SW.DATA_KBN = " & Com01Def.DATA_KBN.Ureage & " "
+                strSQL = strSQL & " SW.LOG_FL = " & FKDef.genmLogKbn.Cur & " AND "
+                strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 ds1 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds1, "")
@@ -390,8 +390,8 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " DR11_URI_HD_LOG AS UHL "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " UHL.LOG_FL = " & Com01Def.LOG_FL.Akadata & " AND "
-                strSQL = strSQL & " UHL.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " UHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                strSQL = strSQL & " UHL.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
                 ' Single quotes in the company code are doubled so the value stays one SQL string
                 ' literal. Unlike the work-table query above, this query is limited to the current
                 ' company.
@@ -419,7 +419,7 @@ Partial Module JournalWorkModule
                     '------------------------------------------------------------
                     'WF24_SIWAKE_URI赤データ作成
                     '------------------------------------------------------------
-                    nRet = Insert_WF24_SIWAKE_URI_Aka(CInt(ds2.Tables(0).Rows(findno)("DATA_NO")), strInsDate, enmDataKbn.Rireki_Du, PO_ErrMsg, CType(ds2.Tables(0).Rows(findno)("MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    nRet = Insert_WF24_SIWAKE_URI_Aka(CInt(ds2.Tables(0).Rows(findno)("DATA_NO")), strInsDate, enmDataKbn.Rireki_Del, PO_ErrMsg, CType(ds2.Tables(0).Rows(findno)("MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                     If nRet <> 0 Then
                         Exit Function
                     End If
@@ -517,9 +517,9 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " WF24_SIWAKE_NYK AS SW "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SW.LOG_FL = " & Com01Def.LOG_FL.Rireki_NotDel & " AND "
-                strSQL = strSQL & " SW.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
-                strSQL = strSQL & " SW.DATA_KBN = " & Com01Def.DATA_KBN.Ureage & " "
+                strSQL = strSQL & " SW.LOG_FL = " & FKDef.genmLogKbn.Cur & " AND "
+                strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 ds1 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds1, "")
@@ -569,8 +569,8 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " DR71_NYUKN_HD_LOG AS NHL "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " NHL.LOG_FL = " & Com01Def.LOG_FL.Akadata & " AND "
-                strSQL = strSQL & " NHL.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " NHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                strSQL = strSQL & " NHL.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
                 strSQL = strSQL & " NHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
                 ds2 = New DataSet
@@ -592,7 +592,7 @@ Partial Module JournalWorkModule
                     '------------------------------------------------------------
                     'WF24_SIWAKE_NYK赤データ作成
                     '------------------------------------------------------------
-                    nRet = Insert_WF24_SIWAKE_NYK_Aka(CInt(ds2.Tables(0).Rows(findno)("DATA_NO")), strInsDate, enmDataKbn.Rireki_Du, PO_ErrMsg, CType(ds2.Tables(0).Rows(findno)("MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    nRet = Insert_WF24_SIWAKE_NYK_Aka(CInt(ds2.Tables(0).Rows(findno)("DATA_NO")), strInsDate, enmDataKbn.Rireki_Del, PO_ErrMsg, CType(ds2.Tables(0).Rows(findno)("MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                     If nRet <> 0 Then
                         Exit Function
                     End If
@@ -687,9 +687,9 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " WF24_SIWAKE_SIR AS SW "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SW.LOG_FL = " & Com01Def.LOG_FL.Rireki_NotDel & " AND "
-                strSQL = strSQL & " SW.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
-                strSQL = strSQL & " SW.DATA_KBN = " & Com01Def.DATA_KBN.Ureage & " "
+                strSQL = strSQL & " SW.LOG_FL = " & FKDef.genmLogKbn.Cur & " AND "
+                strSQL = strSQL & " SW.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 ds1 = New DataSet
                 rtn = gcnnMain.ExecuteAdapter(strSQL, ds1, "")
@@ -737,8 +737,8 @@ Partial Module JournalWorkModule
                 strSQL = strSQL & "FROM "
                 strSQL = strSQL & " DR31_SIR_HD_LOG AS SHL "
                 strSQL = strSQL & "WHERE "
-                strSQL = strSQL & " SHL.LOG_FL = " & Com01Def.LOG_FL.Akadata & " AND "
-                strSQL = strSQL & " SHL.TENSO_FL = " & Com01Def.TENSO_FL.Mishori & " AND "
+                strSQL = strSQL & " SHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                strSQL = strSQL & " SHL.TENSO_FL = " & FKDef.genmTensoFl.Henko & " AND "
                 strSQL = strSQL & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
                 ds2 = New DataSet
@@ -760,7 +760,7 @@ Partial Module JournalWorkModule
                     '------------------------------------------------------------
                     'WF24_SIWAKE_SIR赤データ作成
                     '------------------------------------------------------------
-                    nRet = Insert_WF24_SIWAKE_SIR_Aka(CInt(ds2.Tables(0).Rows(findno)("DATA_NO")), strInsDate, enmDataKbn.Rireki_Du, PO_ErrMsg, CType(ds2.Tables(0).Rows(findno)("MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo))
+                    nRet = Insert_WF24_SIWAKE_SIR_Aka(CInt(ds2.Tables(0).Rows(findno)("DATA_NO")), strInsDate, enmDataKbn.Rireki_Del, PO_ErrMsg, CType(ds2.Tables(0).Rows(findno)("MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo))
                     If nRet <> 0 Then
                         Exit Function
                     End If

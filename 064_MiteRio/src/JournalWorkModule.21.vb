@@ -112,9 +112,9 @@ Partial Module JournalWorkModule
             ' The two modes take opposite sides of Sw_Toroku, so a normal run and a cancel run
             ' never read the same rows.
             If PI_IsAkaTenki = True Then
-                strSQL = strSQL & " SW.DATA_KBN <> " & CType(genmSiwakeKbn.Sw_Toroku, Integer) & " "
+                strSQL = strSQL & " SW.DATA_KBN <> " & CType(enmDataKbn.Real, Integer) & " "
             Else
-                strSQL = strSQL & " SW.DATA_KBN = " & CType(genmSiwakeKbn.Sw_Toroku, Integer) & " "
+                strSQL = strSQL & " SW.DATA_KBN = " & CType(enmDataKbn.Real, Integer) & " "
             End If
 
             strSQL = strSQL & "GROUP BY "
@@ -223,7 +223,7 @@ Partial Module JournalWorkModule
 
                 ' A row whose amount sign is Minus is marked for a reverse entry. The entry is
                 ' built in full first, then passed to GyakuSiwake.
-                If CType(rsWk.Item("KNG_FUGO"), Integer) = CInt(genmKanGakuFugo.Minus) _
+                If CType(rsWk.Item("KNG_FUGO"), Integer) = -1 _
                     Then
                     IsGyaku = True
                 Else

@@ -99,14 +99,14 @@ Partial Module JournalWorkModule
             sSQL = sSQL & " INNER JOIN C84_DAIJIN AS DSM ON "
             sSQL = sSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             sSQL = sSQL & "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            sSQL = sSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.Sha & ") "
+            sSQL = sSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.ToriskGrp & ") "
             sSQL = sSQL & "WHERE "
             ' Reversed posting reads every record except Teisei records; otherwise only Teisei
             ' records are read.
             If PI_IsAkaTenki = True Then
-                sSQL = sSQL & " SW.DATA_KBN <> " & genmDataKbn.Teisei & " "
+                sSQL = sSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                sSQL = sSQL & " SW.DATA_KBN = " & genmDataKbn.Teisei & " "
+                sSQL = sSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             sSQL = sSQL & "GROUP BY "
             sSQL = sSQL & " SW.SIRSK_CD, "
@@ -197,7 +197,7 @@ Partial Module JournalWorkModule
                     tGrpKey.VoucherNo = _journalSlipNo
 
                     '伝票日付
-                    If g_nSyutuKjn = genmSyutuKjn.F1_Hanni Then
+                    If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                         ' In range mode the voucher date is the end date. Otherwise it is the
                         ' converted start date.
                         tGrpKey.VoucherDate = VoucherDateTo.Trim
@@ -341,7 +341,7 @@ Partial Module JournalWorkModule
                         '----------------------------------------------------------------------------
                         '   摘要フォーマット：0107～0110 取引先コード 補助コード
                         '----------------------------------------------------------------------------
-                        If g_nSyutuKjn = genmSyutuKjn.F1_Hanni Then
+                        If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                             .Summary = Right(VoucherDateFrom, 4) & "～" & Right(VoucherDateTo, 4) & " " & _
                                        Trim(tGrpKey.TORISK_CD) & " " & _
                                        Trim(tGrpKey.TORISK_DAIJIN_HJO)

@@ -320,8 +320,8 @@ Partial Module JournalWorkModule
 #Region "４－７－２－１　取得した仕訳を決算ID毎に分類（売上）"
 
          ' Sources are added in the order sales, receipts, payments, in-house, so rows keep that
-         ' order inside each period. A source is skipped when its kubun is NoTen.
-         If g_nUriTenkiKbn <> genmTenkiKbn.NoTen Then
+         ' order inside each period. A source is skipped when its kubun is None.
+         If g_nUriTenkiKbn <> genmTenkiKbn.None Then
 
             For idx As Integer = 1 To g_UriSiwake.Length - 1
                ' The first voucher date without a closing date stops the whole grouping.
@@ -351,7 +351,7 @@ Partial Module JournalWorkModule
 
 #Region "４－７－２－２　取得した仕訳を決算ID毎に分類（入金）"
 
-         If g_nNykTenkiKbn <> genmTenkiKbn.NoTen Then
+         If g_nNykTenkiKbn <> genmTenkiKbn.None Then
 
             For idx As Integer = 1 To g_NykSiwake.Length - 1
                If FK01_CalcKessanYmd(g_NykSiwake(idx).DENPYO_YMD, strKessanYmd) <> 0 Then
@@ -378,7 +378,7 @@ Partial Module JournalWorkModule
 
 #Region "４－７－２－３　取得した仕訳を決算ID毎に分類（支払い）"
 
-         If g_nSirTenkiKbn <> genmTenkiKbn.NoTen Then
+         If g_nSirTenkiKbn <> genmTenkiKbn.None Then
 
             For idx As Integer = 1 To g_SirSiwake.Length - 1
                If FK01_CalcKessanYmd(g_SirSiwake(idx).DENPYO_YMD, strKessanYmd) <> 0 Then
@@ -406,7 +406,7 @@ Partial Module JournalWorkModule
 
 #Region "４－７－２－４　取得した仕訳を決算ID毎に分類（社内）"
 
-         If g_nShaTenkiKbn <> genmTenkiKbn.NoTen Then
+         If g_nShaTenkiKbn <> genmTenkiKbn.None Then
 
             For idx As Integer = 1 To g_ShaSiwake.Length - 1
                If FK01_CalcKessanYmd(g_ShaSiwake(idx).DENPYO_YMD, strKessanYmd) <> 0 Then
@@ -571,8 +571,8 @@ Partial Module JournalWorkModule
          strSql = strSql & "WHERE"
          ' Only work rows of this data kind, not yet sent or due for recalculation, and with
          ' KEIJO_FL 1 are counted.
-         strSql = strSql & " SW.DATA_KBN = " & genmDataKbn.UriNyk_Uri & " AND "
-         strSql = strSql & " SW.TENSO_FL IN (" & genmTensoFl.Miso & ", " & genmTensoFl.ReCalc & ") AND "
+         strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+         strSql = strSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
          strSql = strSql & " SW.KEIJO_FL = 1 AND "
          strSql = strSql & " UH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
@@ -645,7 +645,7 @@ Partial Module JournalWorkModule
          ' matched DATA_NO is updated.
          strSql = strSql & "   UHL.DATA_NO = SW.DATA_NO) "
          strSql = strSql & "WHERE "
-         strSql = strSql & " SW.TENSO_FL IN (" & genmTensoFl.Miso & ", " & genmTensoFl.ReCalc & ") AND "
+         strSql = strSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
          strSql = strSql & " SW.KEIJO_FL = 1 AND "
          strSql = strSql & " UHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
@@ -704,8 +704,8 @@ Partial Module JournalWorkModule
 
          Dim strSql As String = ""
 
-         ' Sets TENSO_FL back to 0 only for headers whose work row is in ReCalc with KEIJO_FL
-         ' MisoFix. CNTER is still incremented.
+         ' Sets TENSO_FL back to 0 only for headers whose work row is in Henko with KEIJO_FL
+         ' Mi. CNTER is still incremented.
          strSql = strSql & "UPDATE D11_URI_HD "
          strSql = strSql & "SET "
          strSql = strSql & " TENSO_FL = 0, "
@@ -717,9 +717,9 @@ Partial Module JournalWorkModule
          strSql = strSql & "   UH.DATA_NO = SW.DATA_NO AND "
          strSql = strSql & "   UH.MNT_YMD = SW.MNT_YMD) "
          strSql = strSql & "WHERE"
-         strSql = strSql & " SW.DATA_KBN = " & genmDataKbn.UriNyk_Uri & " AND "
-         strSql = strSql & " SW.TENSO_FL = " & genmTensoFl.ReCalc & " AND "
-         strSql = strSql & " SW.KEIJO_FL = " & genmKeijoFl.MisoFix & " AND "
+         strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+         strSql = strSql & " SW.TENSO_FL = " & genmTensoFl.Henko & " AND "
+         strSql = strSql & " SW.KEIJO_FL = " & genmKeijoFl.Mi & " AND "
          strSql = strSql & " UH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
          Dim nCount As Integer = 0
@@ -789,8 +789,8 @@ Partial Module JournalWorkModule
          ' The match needs both DATA_NO and MNT_YMD to be equal.
          strSql = strSql & "   NH.MNT_YMD = SW.MNT_YMD) "
          strSql = strSql & "WHERE"
-         strSql = strSql & " SW.DATA_KBN = " & genmDataKbn.UriNyk_Uri & " AND "
-         strSql = strSql & " SW.TENSO_FL IN (" & genmTensoFl.Miso & ", " & genmTensoFl.ReCalc & ") AND "
+         strSql = strSql & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+         strSql = strSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
          strSql = strSql & " NH.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
          Dim nCount As Integer = 0

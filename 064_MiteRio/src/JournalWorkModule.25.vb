@@ -53,7 +53,7 @@ Partial Module JournalWorkModule
             sSql = sSql & "WHERE "
             ' Only work rows at _0_TENSO_IRAI or _2_JIKKOU_ZUMI are taken. Headers whose work
             ' rows are in any other state are left as they are.
-            sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
+            sSql = sSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
             sSql = sSql & " NHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
             nRtn = FK01.gcnnMain.RunSql(sSql, 0)
             If nRtn = Com01Def.Com01Err.LockErr Then
@@ -121,11 +121,11 @@ Partial Module JournalWorkModule
             ' copied into the work table is not updated.
             sSql = sSql & "   SH.MNT_YMD = SW.MNT_YMD) "
             sSql = sSql & "WHERE"
-            sSql = sSql & " SW.DATA_KBN = " & EN_DATA_KBN._0_SIR & " AND "
-            sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
+            sSql = sSql & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+            sSql = sSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
             ' Only purchases at _1_KESN are marked here. Rows still at _0_MI_KESN are handled
             ' by Update_D31_SIR_HD_All_Off.
-            sSql = sSql & " SW.KEIJO_FL = " & EN_KEIJO_FL._1_KESN & " AND "
+            sSql = sSql & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
             nRtn = FK01.gcnnMain.RunSql(sSql, 0)
             If nRtn = Com01Def.Com01Err.LockErr Then
@@ -185,8 +185,8 @@ Partial Module JournalWorkModule
             ' number is updated.
             sSql = sSql & "   SHL.DATA_NO = SW.DATA_NO) "
             sSql = sSql & "WHERE "
-            sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
-            sSql = sSql & " SW.KEIJO_FL = " & EN_KEIJO_FL._1_KESN & " AND " '確定された仕入のみ
+            sSql = sSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
+            sSql = sSql & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND " '確定された仕入のみ
             sSql = sSql & " SHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
             nRtn = FK01.gcnnMain.RunSql(sSql, 0)
             If nRtn = Com01Def.Com01Err.LockErr Then
@@ -239,7 +239,7 @@ Partial Module JournalWorkModule
             ' This resets rather than marks. Work rows at _2_JIKKOU_ZUMI whose KEIJO_FL is
             ' still _0_MI_KESN go back to _0_TENSO_IRAI. The KEIJO_FL test differs from
             ' Update_D31_SIR_HD_All, so the two never select the same work row.
-            sSql = sSql & " TENSO_FL = " & EN_TENSO_FL._0_TENSO_IRAI & ", "
+            sSql = sSql & " TENSO_FL = " & genmTensoFl.Mi & ", "
             sSql = sSql & " CNTER = CNTER + 1 "
             sSql = sSql & "FROM "
             sSql = sSql & " D31_SIR_HD AS SH "
@@ -248,9 +248,9 @@ Partial Module JournalWorkModule
             sSql = sSql & "   SH.DATA_NO = SW.DATA_NO AND "
             sSql = sSql & "   SH.MNT_YMD = SW.MNT_YMD) "
             sSql = sSql & "WHERE"
-            sSql = sSql & " SW.DATA_KBN = " & EN_DATA_KBN._0_SIR & " AND "
-            sSql = sSql & " SW.TENSO_FL = " & EN_TENSO_FL._2_JIKKOU_ZUMI & " AND "
-            sSql = sSql & " SW.KEIJO_FL = " & EN_KEIJO_FL._0_MI_KESN & " AND "
+            sSql = sSql & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+            sSql = sSql & " SW.TENSO_FL = " & genmTensoFl.Henko & " AND "
+            sSql = sSql & " SW.KEIJO_FL = " & genmKeijoFl.Mi & " AND "
             sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
             nRtn = FK01.gcnnMain.RunSql(sSql, 0)
             If nRtn = Com01Def.Com01Err.LockErr Then
@@ -312,8 +312,8 @@ Partial Module JournalWorkModule
             sSql = sSql & "   SH.DATA_NO = SW.DATA_NO AND "
             sSql = sSql & "   SH.MNT_YMD = SW.MNT_YMD) "
             sSql = sSql & "WHERE"
-            sSql = sSql & " SW.DATA_KBN = " & EN_DATA_KBN._0_SIR & " AND "
-            sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
+            sSql = sSql & " SW.DATA_KBN = " & enmDataKbn.Real & " AND "
+            sSql = sSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
             sSql = sSql & " SH.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
             nRtn = FK01.gcnnMain.RunSql(sSql, 0)
             If nRtn = Com01Def.Com01Err.LockErr Then
@@ -372,7 +372,7 @@ Partial Module JournalWorkModule
             ' Joined on DATA_NO alone, so every log row with that data number is updated.
             sSql = sSql & "   SHL.DATA_NO = SW.DATA_NO) "
             sSql = sSql & "WHERE "
-            sSql = sSql & " SW.TENSO_FL IN (" & EN_TENSO_FL._0_TENSO_IRAI & ", " & EN_TENSO_FL._2_JIKKOU_ZUMI & ") AND "
+            sSql = sSql & " SW.TENSO_FL IN (" & genmTensoFl.Mi & ", " & genmTensoFl.Henko & ") AND "
             sSql = sSql & " SHL.KAISYA_CD = '" & QuoteSqlText(FK01.gstrKaiCd) & "' "
             nRtn = FK01.gcnnMain.RunSql(sSql, 0)
             If nRtn = Com01Def.Com01Err.LockErr Then
@@ -447,10 +447,10 @@ Partial Module JournalWorkModule
             ' codes, not names.
             sSql = sSql & " " & g_nOutKbn & ", "
             sSql = sSql & " " & g_nSyutuKjn & ", "
-            ' Only the Ymd basis stores a full range. Otherwise KIKAN_FROM holds
+            ' Only the Voucher basis stores a full range. Otherwise KIKAN_FROM holds
             ' VoucherDateFrom passed through DateConverter.Com06_DDto99, and KIKAN_TO is
             ' written as an empty literal.
-            If g_nSyutuKjn = genmSyutuKjn.Ymd Then
+            If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                 sSql = sSql & " '" & QuoteSqlText(VoucherDateFrom) & "', "
                 sSql = sSql & " '" & QuoteSqlText(VoucherDateTo) & "', "
             Else
@@ -582,7 +582,7 @@ Partial Module JournalWorkModule
                             ' current file is left partly written, and files already finished
                             ' stay on disk.
                             MakeSiwakeTxt = -100
-                            PO_ErrMsg = C_MSG_095 '処理を中止しました。
+                            PO_ErrMsg = "処理を中止しました。" '処理を中止しました。
                             Exit Function
                         End If
                     Next i

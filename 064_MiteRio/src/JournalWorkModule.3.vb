@@ -45,9 +45,9 @@ Partial Module JournalWorkModule
                 sSql = sSql & "FROM "
                 sSql = sSql & " WF24_SIWAKE_SHA AS SW "
                 sSql = sSql & "WHERE "
-                sSql = sSql & " SW.LOG_FL = " & enmDataKbn.Tujo & " AND "
-                sSql = sSql & " SW.TENSO_FL = " & CStr(genmTenkiKbn.Aitenasi_tenki) & " AND "
-                sSql = sSql & " SW.DATA_KBN = " & genDataKbn.Shiire & " "
+                sSql = sSql & " SW.LOG_FL = " & FKDef.genmLogKbn.Cur & " AND "
+                sSql = sSql & " SW.TENSO_FL = " & CStr(FKDef.genmTensoFl.Henko) & " AND "
+                sSql = sSql & " SW.DATA_KBN = " & enmDataKbn.Real & " "
 
                 '読込結果をバインド
                 DS_WK = New DataSet
@@ -103,8 +103,8 @@ Partial Module JournalWorkModule
                 sSql = sSql & "FROM "
                 sSql = sSql & " DR81_SHA_HD_LOG AS SHL "
                 sSql = sSql & "WHERE "
-                sSql = sSql & " SHL.LOG_FL = " & enmDataKbn.Rireki_Zei & " AND "
-                sSql = sSql & " SHL.TENSO_FL = " & CStr(genmTenkiKbn.Aitenasi_tenki) & " AND "
+                sSql = sSql & " SHL.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND "
+                sSql = sSql & " SHL.TENSO_FL = " & CStr(FKDef.genmTensoFl.Henko) & " AND "
                 sSql = sSql & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
                 '読込結果をバインド
@@ -124,7 +124,7 @@ Partial Module JournalWorkModule
                         GoTo EXIT_FUNCTION
                     End If
                     'あか仕訳印字データテーブル作成（支払データでデータ区分：消費税）
-                    If Insert_WF24_SIWAKE_SHA_Aka(CInt(DS_LogData.Tables(0).Rows(nRowCnt).Item("DATA_NO")), sMntYmd, enmDataKbn.SiireZei, PO_ErrMsg, CDate(DS_LogData.Tables(0).Rows(nRowCnt).Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo)) <> 0 Then
+                    If Insert_WF24_SIWAKE_SHA_Aka(CInt(DS_LogData.Tables(0).Rows(nRowCnt).Item("DATA_NO")), sMntYmd, enmDataKbn.Rireki_Del, PO_ErrMsg, CDate(DS_LogData.Tables(0).Rows(nRowCnt).Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss.fff", System.Globalization.DateTimeFormatInfo.InvariantInfo)) <> 0 Then
                         GoTo EXIT_FUNCTION
                     End If
 
@@ -199,10 +199,10 @@ EXIT_FUNCTION:
             sSql = sSql & " DR11_URI_HD_LOG AS UHL "
             sSql = sSql & "WHERE "
             sSql = sSql & " UHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
-            sSql = sSql & " UHL.TENSO_FL = " & CStr(genTensoFl.Sumi) & " AND "
-            ' Sales and purchase history also require KEIJO_FL = Kari. Receipt and payment history
+            sSql = sSql & " UHL.TENSO_FL = " & CStr(genmTensoFl.Sumi) & " AND "
+            ' Sales and purchase history also require KEIJO_FL = Sumi. Receipt and payment history
             ' filter only on TENSO_FL and company.
-            sSql = sSql & " UHL.KEIJO_FL = " & CStr(genKeijyoFl.Kari) & " AND "
+            sSql = sSql & " UHL.KEIJO_FL = " & CStr(genmKeijoFl.Sumi) & " AND "
             ' Single quotes are doubled so the company code stays inside its SQL string literal.
             sSql = sSql & " UHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             sSql = sSql & "ORDER BY "
@@ -276,7 +276,7 @@ EXIT_FUNCTION:
             ' Same lookup as the sales version but without the KEIJO_FL condition. 15 still means
             ' no history row.
             sSql = sSql & " NHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
-            sSql = sSql & " NHL.TENSO_FL = " & CStr(genTensoFl.Sumi) & " AND "
+            sSql = sSql & " NHL.TENSO_FL = " & CStr(genmTensoFl.Sumi) & " AND "
             sSql = sSql & " NHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             sSql = sSql & "ORDER BY "
             sSql = sSql & " NHL.MNT_YMD DESC "
@@ -344,11 +344,11 @@ EXIT_FUNCTION:
             sSql = sSql & "FROM "
             sSql = sSql & " DR31_SIR_HD_LOG AS SHL "
             sSql = sSql & "WHERE "
-            ' Same rules as the sales lookup, including KEIJO_FL = Kari. Only the table and
+            ' Same rules as the sales lookup, including KEIJO_FL = Sumi. Only the table and
             ' message differ.
             sSql = sSql & " SHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
-            sSql = sSql & " SHL.TENSO_FL = " & CStr(genTensoFl.Sumi) & " AND "
-            sSql = sSql & " SHL.KEIJO_FL = " & CStr(genKeijyoFl.Kari) & " AND "
+            sSql = sSql & " SHL.TENSO_FL = " & CStr(genmTensoFl.Sumi) & " AND "
+            sSql = sSql & " SHL.KEIJO_FL = " & CStr(genmKeijoFl.Sumi) & " AND "
             sSql = sSql & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             sSql = sSql & "ORDER BY "
             sSql = sSql & " SHL.MNT_YMD DESC "
@@ -419,7 +419,7 @@ EXIT_FUNCTION:
             ' Payment history lookup used by MakeWkData_Sha. It has no KEIJO_FL condition, like
             ' the receipt version.
             sSql = sSql & " SHL.DATA_NO = " & CStr(PI_DataNo) & " AND "
-            sSql = sSql & " SHL.TENSO_FL = " & CStr(genTensoFl.Sumi) & " AND "
+            sSql = sSql & " SHL.TENSO_FL = " & CStr(genmTensoFl.Sumi) & " AND "
             sSql = sSql & " SHL.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
             sSql = sSql & "ORDER BY "
             sSql = sSql & " SHL.MNT_YMD DESC "
@@ -515,7 +515,7 @@ EXIT_FUNCTION:
             sSql = sSql & " KASI_ZEI_HJO_FL "
             sSql = sSql & ") "
             sSql = sSql & "SELECT "
-            sSql = sSql & " " & CStr(genDataKbn.Uri) & " AS DATA_KBN, "
+            sSql = sSql & " " & CStr(enmDataKbn.Real) & " AS DATA_KBN, "
             sSql = sSql & " UH.DATA_NO, "
             sSql = sSql & " UB.MEI_SEQ,"
             sSql = sSql & " UH.DEN_YMD, "
@@ -528,9 +528,9 @@ EXIT_FUNCTION:
             sSql = sSql & " UH.TEKI_NM2, "
             sSql = sSql & " UH.KEIJO_FL, "
             sSql = sSql & " UH.TENSO_FL, "
-            ' Rows written here are tagged LOG_FL = Tujo. The reversing passes select on that
+            ' Rows written here are tagged LOG_FL = Cur. The reversing passes select on that
             ' value to find normal entries.
-            sSql = sSql & " " & CStr(enmDataKbn.Tujo) & " AS LOG_FL, "
+            sSql = sSql & " " & CStr(FKDef.genmLogKbn.Cur) & " AS LOG_FL, "
             sSql = sSql & " UH.MNT_YMD, "
             sSql = sSql & " UB.DENKU_CD, "
             sSql = sSql & " DK.DENKU_RM, "
@@ -578,13 +578,13 @@ EXIT_FUNCTION:
             sSql = sSql & "WHERE "
             ' Every WHERE fragment ends in " AND ". Only the company condition at the end closes
             ' the clause, so it must stay last.
-            sSql = sSql & " DK.SIWAKE_FL = " & CStr(genmSiwakeFL.Siwake_Aru) & " AND "
+            sSql = sSql & " DK.SIWAKE_FL = " & CStr(genmSiwakeFl.Ari) & " AND "
 
-            ' For Sumi output only posted, Kari lines are taken.
+            ' For Sumi output only posted, booked (KEIJO_FL Sumi) lines are taken.
             If g_nOutKbn = genmOutKbn.Sumi Then
-                sSql = sSql & " UH.TENSO_FL = " & CStr(genTensoFl.Sumi) & " AND "
+                sSql = sSql & " UH.TENSO_FL = " & CStr(genmTensoFl.Sumi) & " AND "
 
-                sSql = sSql & " UH.KEIJO_FL = " & CStr(genKeijyoFl.Kari) & " AND "
+                sSql = sSql & " UH.KEIJO_FL = " & CStr(genmKeijoFl.Sumi) & " AND "
 
 
             Else
@@ -596,21 +596,21 @@ EXIT_FUNCTION:
                     ' 留め置き分も含めて抽出する
                     '-----------------------------------------------------------------------------------
                     sSql = sSql & " ("
-                    ' With red/black posting, lines not yet posted with KEIJO_FL = Kari are taken,
-                    ' and so are Mitenki lines still Mikeijyo. The outer parentheses keep the OR
+                    ' With red/black posting, lines not yet posted with KEIJO_FL = Sumi are taken,
+                    ' and so are Henko lines still KEIJO_FL Mi. The outer parentheses keep the OR
                     ' from escaping the other AND conditions.
                     sSql = sSql & " ("
-                    sSql = sSql & " UH.TENSO_FL <> " & CStr(genTensoFl.Sumi) & " AND "
-                    sSql = sSql & " UH.KEIJO_FL = " & CStr(genKeijyoFl.Kari) & " "
+                    sSql = sSql & " UH.TENSO_FL <> " & CStr(genmTensoFl.Sumi) & " AND "
+                    sSql = sSql & " UH.KEIJO_FL = " & CStr(genmKeijoFl.Sumi) & " "
                     sSql = sSql & " ) OR ( "
 
                     '-----------------------------------------------------------------------------------
                     ' 転記区分(未転記・転記済み)によって、併用でありながら未転記分のデータを
                     ' 抽出しなければならい場合の処理
                     '-----------------------------------------------------------------------------------
-                    sSql = sSql & " UH.TENSO_FL = " & CStr(genTensoFl.Mitenki) & " AND "
+                    sSql = sSql & " UH.TENSO_FL = " & CStr(genmTensoFl.Henko) & " AND "
 
-                    sSql = sSql & " UH.KEIJO_FL = " & CStr(genKeijyoFl.Mikeijyo) & " "
+                    sSql = sSql & " UH.KEIJO_FL = " & CStr(genmKeijoFl.Mi) & " "
                     sSql = sSql & " )"
                     sSql = sSql & " ) AND "
                 Else
@@ -618,17 +618,17 @@ EXIT_FUNCTION:
                     '-----------------------------------------------------------------------------------
                     ' 転記区分(未転記・転記済み)によって、併用ない場合に通常処理
                     '-----------------------------------------------------------------------------------
-                    sSql = sSql & " UH.TENSO_FL <> " & CStr(genTensoFl.Sumi) & " AND "
-                    sSql = sSql & " UH.KEIJO_FL = " & CStr(genKeijyoFl.Kari) & " AND "
+                    sSql = sSql & " UH.TENSO_FL <> " & CStr(genmTensoFl.Sumi) & " AND "
+                    sSql = sSql & " UH.KEIJO_FL = " & CStr(genmKeijoFl.Sumi) & " AND "
                 End If
 
             End If
 
 
-            ' With kstSimeDate, DEN_YMD is filtered by an inclusive range where either end may be
+            ' With Voucher, DEN_YMD is filtered by an inclusive range where either end may be
             ' blank. With any other value, SIME_YMD must equal the converted From value and
             ' VoucherDateTo is ignored. Both blank means no date filter.
-            If g_nSyutuKjn = genmSyutuKjn.kstSimeDate Then          ' 「伝票日付基準」の指定
+            If g_nSyutuKjn = genmSyutuKjn.Voucher Then          ' 「伝票日付基準」の指定
 
                 '伝票日付From
                 If VoucherDateFrom.Trim <> "" Then

@@ -63,8 +63,8 @@ Partial Module JournalWorkModule
             ' The SELECT list maps to the INSERT column list by position only. A column added or
             ' moved here must be added or moved at the same place in the list above.
             strInsert = strInsert & "SELECT "
-            ' DATA_KBN and LOG_FL are both written as Kuro for rows taken from current slips.
-            strInsert = strInsert & " " & CInt(enmDataKbn.Kuro) & " AS DATA_KBN, "                 '1-1.データ区分
+            ' DATA_KBN and LOG_FL are both written as 0 (enmDataKbn.Real / genmLogKbn.Cur) for rows taken from current slips.
+            strInsert = strInsert & " " & CInt(enmDataKbn.Real) & " AS DATA_KBN, "                 '1-1.データ区分
             strInsert = strInsert & " SH.DATA_NO, "                        '1-2.データ№
             strInsert = strInsert & " SB.MEI_SEQ,"                                                  '1-3.明細SEQ
             strInsert = strInsert & " SH.DEN_YMD, "                        '3.伝票年月日
@@ -77,7 +77,7 @@ Partial Module JournalWorkModule
             strInsert = strInsert & " SH.TEKI_NM2, "                       '17-2.摘要
             strInsert = strInsert & " SH.KEIJO_FL, "                       '22.計上区分
             strInsert = strInsert & " SH.TENSO_FL, "                       '23.転送区分
-            strInsert = strInsert & " " & CInt(enmDataKbn.Kuro) & " AS LOG_FL, "                                 '1-4.ログ分類
+            strInsert = strInsert & " " & CInt(FKDef.genmLogKbn.Cur) & " AS LOG_FL, "                                 '1-4.ログ分類
             strInsert = strInsert & " SH.MNT_YMD, "                        '53.最終更新日 
             strInsert = strInsert & " SB.DENKU_CD, "                       '9.伝区コード
             strInsert = strInsert & " DK.DENKU_RM, "                       '評価セルの時の伝区名称
@@ -153,36 +153,36 @@ Partial Module JournalWorkModule
             ' This condition is always written first, so the WHERE clause is never empty even when
             ' no date bounds are given. The optional filters below depend on something already
             ' standing before them.
-            strInsert = strInsert & " DK.SIWAKE_FL = " & CInt(MDL_F10_009.enmSiwakeSetteiFlg.Siwake) & " AND "
+            strInsert = strInsert & " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND "
             ' Status filter. Sumi takes only slips that are both transferred and booked. With
             ' red/black posting on, it takes untransferred booked slips plus slips marked
             ' deleted-before-transfer that are not booked. With it off, it takes only
             ' untransferred booked slips.
             If g_nOutKbn = genmOutKbn.Sumi Then
                 '済のみ
-                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Keijo) & " AND "
+                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND "
             ElseIf FK01.gunyAKAKUROTENKI_KBN = FKDef.genmAkakuroTenkiKbn.Ari Then
                 '赤黒転記ありの場合
                 strInsert = strInsert & " ("
                 strInsert = strInsert & " ("
-                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Keijo) & " "
+                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " "
                 strInsert = strInsert & " ) OR ( "
-                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.enmTensoFl.Mi_Tenso_Sakujo) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Mi_Keijo) & " "
+                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.genmTensoFl.Henko) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Mi) & " "
                 strInsert = strInsert & " )"
                 strInsert = strInsert & " ) AND "
             Else
                 '赤黒転記なしの場合
-                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
-                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.enmKeijoFl.Keijo) & " AND "
+                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
+                strInsert = strInsert & " SH.KEIJO_FL = " & CInt(FKDef.genmKeijoFl.Sumi) & " AND "
             End If
             ' A blank bound is left out, so with both bounds blank the range is open at both ends.
             ' In closing-date mode only VoucherDateFrom is used, converted by Com06_DDto99, and
             ' VoucherDateTo is ignored. Neither value may be Nothing: Trim on Nothing throws, and
             ' the function then returns -255 through the Catch.
-            If g_nSyutuKjn = genmSyutuKjn.DenYmdFrTo Then
+            If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                 If VoucherDateFrom.Trim() <> "" Then
                     ' Doubling single quotes keeps the value inside the SQL string literal. Both
                     ' bounds are inclusive and are compared as quoted text.
@@ -310,7 +310,7 @@ Insert_WF24_SIWAKE_SIR_Exit:
             ' time instead of the snapshot time. If PI_MntYmd_Del is omitted, an empty string is
             ' written as MNT_YMD. Other kinds copy status, log class and time from the snapshot.
             If PI_DataKbn = enmDataKbn.Rireki_Del Then
-                strInsert = strInsert & " " & CInt(FKDef.enmTensoFl.Mi_Tenso_Sakujo) & " AS TENSO_FL, "            '23.転送区分（転送未済(削除)にする）
+                strInsert = strInsert & " " & CInt(FKDef.genmTensoFl.Henko) & " AS TENSO_FL, "            '23.転送区分（転送未済(削除)にする）
                 strInsert = strInsert & " " & CInt(enmDataKbn.Rireki_Del) & " AS LOG_FL, "                                    '1-4.ログ分類
                 strInsert = strInsert & " '" & Replace(PI_MntYmd_Del, "'", "''") & "' AS MNT_YMD, "                                     '（削除日時）
             Else
@@ -380,7 +380,7 @@ Insert_WF24_SIWAKE_SIR_Exit:
             strInsert = strInsert & "   SHL.BUKA_CD = BK.BUKA_CD) "
 
             strInsert = strInsert & "WHERE "
-            strInsert = strInsert & " DK.SIWAKE_FL = " & CInt(MDL_F10_009.enmSiwakeSetteiFlg.Siwake) & " AND "
+            strInsert = strInsert & " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND "
 
             strInsert = strInsert & " SHL.DATA_NO = " & CInt(PI_DataNo) & " AND "
             ' PI_MntYmd must match the stored MNT_YMD text exactly, or no line is selected. An
@@ -464,7 +464,7 @@ Insert_WF24_SIWAKE_SIR_Aka_Exit:
             strInsert = strInsert & ") "
 
             strInsert = strInsert & "SELECT "
-            strInsert = strInsert & " " & CInt(enmDataKbn.Kuro) & " AS DATA_KBN, "                 '1-1.データ区分
+            strInsert = strInsert & " " & CInt(enmDataKbn.Real) & " AS DATA_KBN, "                 '1-1.データ区分
             strInsert = strInsert & " SH.DATA_NO, "                        '1-2.データ№
             strInsert = strInsert & " SB.MEI_SEQ,"                                                  '1-3.明細SEQ
             strInsert = strInsert & " SH.DEN_YMD, "                        '3.伝票年月日
@@ -476,7 +476,7 @@ Insert_WF24_SIWAKE_SIR_Aka_Exit:
             strInsert = strInsert & " SH.TEKI_NM1, "                       '17-1.摘要
             strInsert = strInsert & " SH.TEKI_NM2, "                       '17-2.摘要
             strInsert = strInsert & " SH.TENSO_FL, "                       '23.転送区分
-            strInsert = strInsert & " " & CInt(enmDataKbn.Kuro) & " AS LOG_FL, "                                 '1-4.ログ分類
+            strInsert = strInsert & " " & CInt(FKDef.genmLogKbn.Cur) & " AS LOG_FL, "                                 '1-4.ログ分類
             strInsert = strInsert & " SH.MNT_YMD, "                        '53.最終更新日 
             strInsert = strInsert & " SB.DENKU_CD, "                       '9.伝区コード
             strInsert = strInsert & " DK.DENKU_RM, "                       '評価セルの時の伝区名称
@@ -530,16 +530,16 @@ Insert_WF24_SIWAKE_SIR_Aka_Exit:
             strInsert = strInsert & "   SB.KOZA_CD = KZ.KOZA_CD) "
 
             strInsert = strInsert & "WHERE "
-            strInsert = strInsert & " DK.SIWAKE_FL = " & CInt(MDL_F10_009.enmSiwakeSetteiFlg.Siwake) & " AND "
+            strInsert = strInsert & " DK.SIWAKE_FL = " & CInt(FKDef.genmSiwakeFl.Ari) & " AND "
             ' Sumi takes transferred slips only; any other output class takes every slip not yet
             ' transferred.
             If g_nOutKbn = genmOutKbn.Sumi Then
                 '済のみ
-                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
+                strInsert = strInsert & " SH.TENSO_FL = " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
             Else
-                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.enmTensoFl.Tenso) & " AND "
+                strInsert = strInsert & " SH.TENSO_FL <> " & CInt(FKDef.genmTensoFl.Sumi) & " AND "
             End If
-            If g_nSyutuKjn = genmSyutuKjn.DenYmdFrTo Then
+            If g_nSyutuKjn = genmSyutuKjn.Voucher Then
                 If VoucherDateFrom.Trim() <> "" Then
                     strInsert = strInsert & " SH.DEN_YMD >= '" & Replace(VoucherDateFrom, "'", "''") & "' AND "
                 End If

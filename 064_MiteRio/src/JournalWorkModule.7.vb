@@ -795,8 +795,8 @@ Update_WF24_SIWAKE_URI_Err:
 			strSQL.AppendLine("  CASE GENKAKE_FL ")
 			' Each code is quoted with its single quotes doubled, so a code that contains a quote
 			' stays one literal.
-			strSQL.AppendLine("   WHEN " & genmGenkaKbn.Cash & " THEN '" & Replace(PI_KasiZeiKmk_Cash, "'", "''") & "' ")
-			strSQL.AppendLine("   WHEN " & genmGenkaKbn.Mae & " THEN '" & Replace(PI_KasiZeiKmk_Mae, "'", "''") & "' ")
+			strSQL.AppendLine("   WHEN " & genmGenKakeFl.Cash & " THEN '" & Replace(PI_KasiZeiKmk_Cash, "'", "''") & "' ")
+			strSQL.AppendLine("   WHEN " & genmGenKakeFl.Mae & " THEN '" & Replace(PI_KasiZeiKmk_Mae, "'", "''") & "' ")
 			strSQL.AppendLine("   ELSE '" & Replace(PI_KasiZeiKmk_Kake, "'", "''") & "' ")
 			strSQL.AppendLine("  END ")
 			strSQL.AppendLine(" ), ")

@@ -223,16 +223,16 @@ Partial Module JournalWorkModule
             strSQL = strSQL & " INNER JOIN C84_DAIJIN AS DSM ON "
             strSQL = strSQL & "  (SW.DENKU_CD = DSM.DENKU_CD AND "
             strSQL = strSQL & "   DSM.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' AND "
-            strSQL = strSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.Uri & ") "
+            strSQL = strSQL & "   DSM.TENKI_KBN = " & genmTenkiKbn.Denpyo & ") "
             strSQL = strSQL & "WHERE "
-            strSQL = strSQL & " SW.KEIJO_FL = " & genmKeijoFl.Only & " AND "
+            strSQL = strSQL & " SW.KEIJO_FL = " & genmKeijoFl.Sumi & " AND "
             ' Tax slip rows are skipped for the Mae and Except tax processing types. Tax slip rows
             ' of other types are still read.
-            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.Mae & ", " & FKDef.genmTaxProcFl.Except & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.Zei & ") AND "
+            strSQL = strSQL & " NOT (SW.TAX_PROC_FL IN ( " & FKDef.genmTaxProcFl.DenSoto & ", " & FKDef.genmTaxProcFl.DenMeisaiSoto & ") AND SW.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & ") AND "
             If PI_IsAkaTenki = True Then
-                strSQL = strSQL & " SW.DATA_KBN <> " & genmDataKbn.Normal & " "
+                strSQL = strSQL & " SW.DATA_KBN <> " & enmDataKbn.Real & " "
             Else
-                strSQL = strSQL & " SW.DATA_KBN = " & genmDataKbn.Normal & " "
+                strSQL = strSQL & " SW.DATA_KBN = " & enmDataKbn.Real & " "
             End If
             strSQL = strSQL & "GROUP BY "
             strSQL = strSQL & " SW.DATA_NO, "

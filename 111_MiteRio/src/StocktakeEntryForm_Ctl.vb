@@ -238,7 +238,7 @@ Partial Public Class StocktakeEntryForm
         Try
             '画面を閉じる時の処理
             iRet = FK01_WriteOpeLog("終了", "")
-            iRet = FK03Nsk.EndSansyo()                          '参照画面処理終了（参照表示中の画面をすべて閉じる）
+            Call FK03Nsk.EndSansyo()                            '参照画面処理終了（参照表示中の画面をすべて閉じる）
 
             'WindowState は 3種類（Normal, Minimized, Maximized)
             'Minimized（最小化）で終了した場合、次回起動時の WindowState は Normal にしておく

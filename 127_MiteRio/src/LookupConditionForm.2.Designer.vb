@@ -420,7 +420,7 @@ Partial Class LookupConditionForm
         Me.txtTukaCd.orgNeedKeyDownSansyo = True
         Me.txtTukaCd.orgNeedValidCheck = True
         Me.txtTukaCd.orgNeedZaikoYou = False
-        Me.txtTukaCd.orgSiyoFlg = MiteRio.UsageFlags.UsageFlag.SiyoAll
+        Me.txtTukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTukaCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tuka
         Me.txtTukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTukaCd.TabIndex = 8
@@ -705,7 +705,7 @@ Partial Class LookupConditionForm
         Me.txtInpman.orgNeedKeyDownSansyo = True
         Me.txtInpman.orgNeedValidCheck = True
         Me.txtInpman.orgNeedZaikoYou = False
-        Me.txtInpman.orgSiyoFlg = MiteRio.UsageFlags.UsageFlag.SiyoAll
+        Me.txtInpman.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtInpman.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtInpman.Size = New System.Drawing.Size(55, 19)
         Me.txtInpman.TabIndex = 19

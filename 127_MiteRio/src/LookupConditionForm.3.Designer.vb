@@ -26,7 +26,7 @@ Partial Class LookupConditionForm
         Me.txtTokskCd.orgNeedKeyDownSansyo = True
         Me.txtTokskCd.orgNeedValidCheck = True
         Me.txtTokskCd.orgNeedZaikoYou = False
-        Me.txtTokskCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
         Me.txtTokskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtTokskCd.TabIndex = 5
@@ -72,7 +72,7 @@ Partial Class LookupConditionForm
         Me.txtNounyuCd.orgNeedKeyDownSansyo = True
         Me.txtNounyuCd.orgNeedValidCheck = True
         Me.txtNounyuCd.orgNeedZaikoYou = False
-        Me.txtNounyuCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtNounyuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtNounyuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Nounyu
         Me.txtNounyuCd.Size = New System.Drawing.Size(126, 19)
         Me.txtNounyuCd.TabIndex = 6
@@ -109,7 +109,7 @@ Partial Class LookupConditionForm
         Me.txtBukaCd.orgNeedKeyDownSansyo = True
         Me.txtBukaCd.orgNeedValidCheck = True
         Me.txtBukaCd.orgNeedZaikoYou = False
-        Me.txtBukaCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtBukaCd.TabIndex = 3
@@ -137,7 +137,7 @@ Partial Class LookupConditionForm
         Me.txtTikuCd.orgNeedKeyDownSansyo = True
         Me.txtTikuCd.orgNeedValidCheck = True
         Me.txtTikuCd.orgNeedZaikoYou = False
-        Me.txtTikuCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTikuCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTikuCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tiku
         Me.txtTikuCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTikuCd.TabIndex = 14
@@ -165,7 +165,7 @@ Partial Class LookupConditionForm
         Me.txtTanCd.orgNeedKeyDownSansyo = True
         Me.txtTanCd.orgNeedValidCheck = True
         Me.txtTanCd.orgNeedZaikoYou = False
-        Me.txtTanCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTanCd.TabIndex = 4
@@ -867,7 +867,7 @@ Partial Class LookupConditionForm
         Me.txtHinCdFr.orgNeedKeyDownSansyo = True
         Me.txtHinCdFr.orgNeedValidCheck = True
         Me.txtHinCdFr.orgNeedZaikoYou = False
-        Me.txtHinCdFr.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinCdFr.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdFr.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdFr.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdFr.TabIndex = 2
@@ -925,7 +925,7 @@ Partial Class LookupConditionForm
         Me.txtHinCdTo.orgNeedKeyDownSansyo = True
         Me.txtHinCdTo.orgNeedValidCheck = True
         Me.txtHinCdTo.orgNeedZaikoYou = False
-        Me.txtHinCdTo.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinCdTo.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCdTo.Size = New System.Drawing.Size(126, 19)
         Me.txtHinCdTo.TabIndex = 3

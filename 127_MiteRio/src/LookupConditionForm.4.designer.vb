@@ -16,7 +16,7 @@ Partial Class LookupConditionForm
         Me.txtSirskCd.orgNeedKeyDownSansyo = True
         Me.txtSirskCd.orgNeedValidCheck = True
         Me.txtSirskCd.orgNeedZaikoYou = False
-        Me.txtSirskCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtSirskCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSirskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Sirsk
         Me.txtSirskCd.Size = New System.Drawing.Size(126, 19)
         Me.txtSirskCd.TabIndex = 31
@@ -53,7 +53,7 @@ Partial Class LookupConditionForm
         Me.txtSoukoCd.orgNeedKeyDownSansyo = True
         Me.txtSoukoCd.orgNeedValidCheck = True
         Me.txtSoukoCd.orgNeedZaikoYou = False
-        Me.txtSoukoCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtSoukoCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtSoukoCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Souko
         Me.txtSoukoCd.Size = New System.Drawing.Size(55, 19)
         Me.txtSoukoCd.TabIndex = 1
@@ -606,7 +606,7 @@ Partial Class LookupConditionForm
         Me.txtTokBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd5.orgNeedValidCheck = True
         Me.txtTokBnrCd5.orgNeedZaikoYou = False
-        Me.txtTokBnrCd5.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr5
         Me.txtTokBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd5.TabIndex = 9
@@ -634,7 +634,7 @@ Partial Class LookupConditionForm
         Me.txtTokBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd4.orgNeedValidCheck = True
         Me.txtTokBnrCd4.orgNeedZaikoYou = False
-        Me.txtTokBnrCd4.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr4
         Me.txtTokBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd4.TabIndex = 8
@@ -680,7 +680,7 @@ Partial Class LookupConditionForm
         Me.txtTokBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd3.orgNeedValidCheck = True
         Me.txtTokBnrCd3.orgNeedZaikoYou = False
-        Me.txtTokBnrCd3.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr3
         Me.txtTokBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd3.TabIndex = 7
@@ -708,7 +708,7 @@ Partial Class LookupConditionForm
         Me.txtTokBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd2.orgNeedValidCheck = True
         Me.txtTokBnrCd2.orgNeedZaikoYou = False
-        Me.txtTokBnrCd2.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr2
         Me.txtTokBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd2.TabIndex = 6
@@ -745,7 +745,7 @@ Partial Class LookupConditionForm
         Me.txtHinBnrCd6.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd6.orgNeedValidCheck = True
         Me.txtHinBnrCd6.orgNeedZaikoYou = False
-        Me.txtHinBnrCd6.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinBnrCd6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd6.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr6
         Me.txtHinBnrCd6.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd6.TabIndex = 28
@@ -782,7 +782,7 @@ Partial Class LookupConditionForm
         Me.txtHinBnrCd5.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd5.orgNeedValidCheck = True
         Me.txtHinBnrCd5.orgNeedZaikoYou = False
-        Me.txtHinBnrCd5.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinBnrCd5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd5.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr5
         Me.txtHinBnrCd5.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd5.TabIndex = 27
@@ -819,7 +819,7 @@ Partial Class LookupConditionForm
         Me.txtHinBnrCd4.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd4.orgNeedValidCheck = True
         Me.txtHinBnrCd4.orgNeedZaikoYou = False
-        Me.txtHinBnrCd4.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinBnrCd4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd4.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr4
         Me.txtHinBnrCd4.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd4.TabIndex = 26
@@ -856,7 +856,7 @@ Partial Class LookupConditionForm
         Me.txtHinBnrCd3.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd3.orgNeedValidCheck = True
         Me.txtHinBnrCd3.orgNeedZaikoYou = False
-        Me.txtHinBnrCd3.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinBnrCd3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd3.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr3
         Me.txtHinBnrCd3.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd3.TabIndex = 25
@@ -893,7 +893,7 @@ Partial Class LookupConditionForm
         Me.txtHinBnrCd2.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd2.orgNeedValidCheck = True
         Me.txtHinBnrCd2.orgNeedZaikoYou = False
-        Me.txtHinBnrCd2.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinBnrCd2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd2.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr2
         Me.txtHinBnrCd2.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd2.TabIndex = 24

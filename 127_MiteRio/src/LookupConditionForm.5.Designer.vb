@@ -168,7 +168,7 @@ Partial Class LookupConditionForm
         Me.txtTokBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtTokBnrCd1.orgNeedValidCheck = True
         Me.txtTokBnrCd1.orgNeedZaikoYou = False
-        Me.txtTokBnrCd1.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.TokskBnr1
         Me.txtTokBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBnrCd1.TabIndex = 5
@@ -205,7 +205,7 @@ Partial Class LookupConditionForm
         Me.txtHinBnrCd1.orgNeedKeyDownSansyo = True
         Me.txtHinBnrCd1.orgNeedValidCheck = True
         Me.txtHinBnrCd1.orgNeedZaikoYou = False
-        Me.txtHinBnrCd1.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtHinBnrCd1.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtHinBnrCd1.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.HinBnr1
         Me.txtHinBnrCd1.Size = New System.Drawing.Size(55, 19)
         Me.txtHinBnrCd1.TabIndex = 23
@@ -270,7 +270,7 @@ Partial Class LookupConditionForm
         Me.txtTokBukaCd.orgNeedKeyDownSansyo = True
         Me.txtTokBukaCd.orgNeedValidCheck = True
         Me.txtTokBukaCd.orgNeedZaikoYou = False
-        Me.txtTokBukaCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokBukaCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokBukaCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Buka
         Me.txtTokBukaCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTokBukaCd.TabIndex = 12
@@ -307,7 +307,7 @@ Partial Class LookupConditionForm
         Me.txtTokTanCd.orgNeedKeyDownSansyo = True
         Me.txtTokTanCd.orgNeedValidCheck = True
         Me.txtTokTanCd.orgNeedZaikoYou = False
-        Me.txtTokTanCd.orgSiyoFlg = UsageFlags.UsageFlag.SiyoAll
+        Me.txtTokTanCd.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
         Me.txtTokTanCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Tanto
         Me.txtTokTanCd.Size = New System.Drawing.Size(55, 19)
         Me.txtTokTanCd.TabIndex = 13

@@ -456,7 +456,7 @@ Partial Public Class FRM_M42_001
         ' Setting Checked raises CheckedChanged only when the value changes. The handler is called
         ' directly so the dependent controls are set even when the button was already checked.
         Call radSiyoOn_CheckedChanged(radGaikoku_No, Nothing)
-        cboSiyoKbn.SelectedIndex = GetValListIdx(m_listSiyoKbn, CStr(defSiyoKbn.Yuko)) '使用区分
+        cboSiyoKbn.SelectedIndex = GetValListIdx(m_listSiyoKbn, CStr(genmSiyoKbn.SiyoOn)) '使用区分
         ' When the login-office setting does not apply, cboJigyou is left without a selection.
         ' KousinSirsk then throws on SelectedItem.Tag until one is chosen.
         If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
@@ -472,7 +472,7 @@ Partial Public Class FRM_M42_001
         lblSirskBnrNm4.Text = ""
         lblSirskBnrNm5.Text = ""
         lblTanRm.Text = ""                      '担当略称
-        cboSirskSyubetu.SelectedIndex = GetValListIdx(m_listSirskSyubetu, CStr(defSirskSyubetu.Other)) '仕入先種別
+        cboSirskSyubetu.SelectedIndex = GetValListIdx(m_listSirskSyubetu, CStr(genmSirskSyubetu.Common)) '仕入先種別
         lblTikuRm.Text = ""                     '地区略称
         chkOyaFl.Checked = True                 '親依存フラグ
         ' Called directly for the same reason: a value that is already True does not raise the
@@ -487,9 +487,9 @@ Partial Public Class FRM_M42_001
         '消費税課税方式
         Select Case FK01.gunyZEI_KEISAN
             Case FKDef.genmZeiKeisan.DenpyoUti
-                cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(FKDef.genmTaxProcFl.DenpyoUti))      '消費税課税方式
+                cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(FKDef.genmTaxProcFl.DenUti))      '消費税課税方式
             Case FKDef.genmZeiKeisan.DenpyoSoto
-                cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(FKDef.genmTaxProcFl.DenpyoSoto))
+                cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(FKDef.genmTaxProcFl.DenSoto))
             Case FKDef.genmZeiKeisan.DenMeisaiSoto
                 cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(FKDef.genmTaxProcFl.DenMeisaiSoto))
             Case FKDef.genmZeiKeisan.Nasi
@@ -498,7 +498,7 @@ Partial Public Class FRM_M42_001
                 ' An unlisted tax setting falls back to the list entry whose value is 0.
                 cboTaxProcFl.SelectedIndex = MstDef.GetValListIdx(m_listTaxProcFl, CStr(0))
         End Select
-        cboTkaSyurui.SelectedIndex = GetValListIdx(m_listTkaSyurui, CStr(defSirskTkaSyurui.TokaKakeRate))  '単価種類
+        cboTkaSyurui.SelectedIndex = GetValListIdx(m_listTkaSyurui, CStr(genmSirskTkaSyurui.HyojunSir))  '単価種類
         ' The rate defaults to 100 alongside the unit-price type chosen above.
         txtTkaKakeRate.Value = 100              '単価掛率
         lblKozaNm.Text = ""                     '口座名
@@ -509,8 +509,8 @@ Partial Public Class FRM_M42_001
         'FB
         chkFbFl.Checked = False                 '総合振込フラグ
         txtFbTesuryo.ReadOnly = True
-        FK04.FK04_GetComboSelectIndex(cboFbTakoFl, CStr(CInt(defFbTakoFl.Sinai)))            '他行フラグ
-        FK04.FK04_GetComboSelectIndex(cboFbKozaSyu, CStr(CInt(defFbKozaSyu.Toza)))           'FB用口座種類
+        FK04.FK04_GetComboSelectIndex(cboFbTakoFl, CStr(CInt(genmFbTakoFl.Tako)))            '他行フラグ
+        FK04.FK04_GetComboSelectIndex(cboFbKozaSyu, CStr(CInt(genmKozaSyu.Toza)))           'FB用口座種類
         ' Called directly so the controls that depend on the fee setting are brought into line
         ' with the defaults above.
         Call cboTesuuryoFl_SelectedIndexChanged(Nothing, Nothing)

@@ -560,7 +560,7 @@ Partial Public Class FRM_M42_001
             If CInt(e.Result) = -255 Then
                 FK01_FncToTopGamenEx(Me.Handle, strWork)
             Else
-                If m_curTaisyo = CurGaku.Itiran Then
+                If m_curTaisyo = enmTaisyo.Itiran Then
                     ShowItiranPanel()
                 Else
                     'Panel「新規・修正」を表示

@@ -84,7 +84,7 @@ Partial Public Class FRM_M42_001
     ''' m_curRow must point at the edited row before this is called.
     ''' </summary>
     Private Sub ShowSimeTypeSubGamen()
-        Dim pobjFrm As New FRM_M42_003
+        Dim pobjFrm As New FRM_M32_003
         Dim strErrMsg As String = ""
         Dim sv As FarPoint.Win.Spread.SheetView
 

@@ -129,167 +129,167 @@ Partial Public Class FRM_M42_001
                 ' With zero rows those ranges would end at -1, so styling and filling are skipped.
                 ' SpdAddRow below still runs.
                 If .RowCount <> 0 Then
-                    .Cells(0, COL_DELCHK, .RowCount - 1, COL_DELCHK).StyleName = C_STYLENAME_DELCHK
-                    ' The text style covers COL_CD through the last column. The integer and
+                    .Cells(0, enmCol.DelBtn, .RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
+                    ' The text style covers enmCol.Cd through the last column. The integer and
                     ' right-aligned styles below must come after it, or this range would overwrite
                     ' them.
-                    .Cells(0, COL_CD, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                    .Cells(0, enmCol.Cd, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
-                    .Cells(0, COL_TEGATA, .RowCount - 1, COL_TEGATA).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, COL_TKA_KAKERATE, .RowCount - 1, COL_TKA_KAKERATE).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, COL_CNTER, .RowCount - 1, COL_CNTER).StyleName = C_STYLENAME_INTEGER
-                    .Cells(0, COL_FB_TESURYO, .RowCount - 1, COL_FB_TESURYO).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.TegataSite, .RowCount - 1, enmCol.TegataSite).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.TkaKakeRate, .RowCount - 1, enmCol.TkaKakeRate).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.Cnter, .RowCount - 1, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
+                    .Cells(0, enmCol.FbTesuryo, .RowCount - 1, enmCol.FbTesuryo).StyleName = C_STYLENAME_INTEGER
 
-                    .Cells(0, COL_BUGYO_TORISK, .RowCount - 1, COL_BUGYO_TORISK).StyleName = C_STYLENAME_TEXT_RIGHT
-                    .Cells(0, COL_DAIJIN_HJO, .RowCount - 1, COL_DAIJIN_HJO).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.BugyoTorisk, .RowCount - 1, enmCol.BugyoTorisk).StyleName = C_STYLENAME_TEXT_RIGHT
+                    .Cells(0, enmCol.DaijinHjo, .RowCount - 1, enmCol.DaijinHjo).StyleName = C_STYLENAME_TEXT_RIGHT
 
                     Dim intRow As Integer = 0
                     For intRow = 0 To m_sirskData.Count - 1
 
-                        .Cells(intRow, COL_CD).Text = Trim(m_sirskData(intRow).CD)
-                        .Cells(intRow, COL_NM1).Text = Trim(m_sirskData(intRow).NM1)
-                        .Cells(intRow, COL_NM2).Text = Trim(m_sirskData(intRow).NM2)
-                        .Cells(intRow, COL_KEISYO).Text = Trim(m_sirskData(intRow).KEISYO_NM)
-                        .Cells(intRow, COL_RM).Text = Trim(m_sirskData(intRow).RM)
-                        .Cells(intRow, COL_KM).Text = Trim(m_sirskData(intRow).KM)
+                        .Cells(intRow, enmCol.Cd).Text = Trim(m_sirskData(intRow).CD)
+                        .Cells(intRow, enmCol.Nm1).Text = Trim(m_sirskData(intRow).NM1)
+                        .Cells(intRow, enmCol.Nm2).Text = Trim(m_sirskData(intRow).NM2)
+                        .Cells(intRow, enmCol.KeisyoNm).Text = Trim(m_sirskData(intRow).KEISYO_NM)
+                        .Cells(intRow, enmCol.Rm).Text = Trim(m_sirskData(intRow).RM)
+                        .Cells(intRow, enmCol.Km).Text = Trim(m_sirskData(intRow).KM)
                         ' Coded values go in pairs: the raw number in one column, and in the
-                        ' _hyouji column the name looked up by GetValListNm in the matching list.
-                        .Cells(intRow, COL_GAIKOKU_FL).Text = CStr(m_sirskData(intRow).GAIKOKU_FL)
-                        .Cells(intRow, COL_GAIKOKU_FL_hyouji).Text = GetValListNm(m_listGaikokuFl, CInt(m_sirskData(intRow).GAIKOKU_FL))
-                        .Cells(intRow, COL_TUKA_CD).Text = Trim(m_sirskData(intRow).TUKA_CD)
+                        ' ...Nm column the name looked up by GetValListNm in the matching list.
+                        .Cells(intRow, enmCol.GaikokuFl).Text = CStr(m_sirskData(intRow).GAIKOKU_FL)
+                        .Cells(intRow, enmCol.GaikokuFlNm).Text = GetValListNm(m_listGaikokuFl, CInt(m_sirskData(intRow).GAIKOKU_FL))
+                        .Cells(intRow, enmCol.TukaCd).Text = Trim(m_sirskData(intRow).TUKA_CD)
 
-                        .Cells(intRow, COL_POST_NO).Text = Trim(m_sirskData(intRow).POST_NO)
-                        .Cells(intRow, COL_ADR1).Text = Trim(m_sirskData(intRow).ADR1)
-                        .Cells(intRow, COL_ADR2).Text = Trim(m_sirskData(intRow).ADR2)
-                        .Cells(intRow, COL_ADR3).Text = Trim(m_sirskData(intRow).ADR3)
-                        .Cells(intRow, COL_ADR4).Text = Trim(m_sirskData(intRow).ADR4)
-                        .Cells(intRow, COL_TELNO).Text = Trim(m_sirskData(intRow).TELNO)
-                        .Cells(intRow, COL_FAXNO).Text = Trim(m_sirskData(intRow).FAXNO)
-                        .Cells(intRow, COL_MAIL).Text = Trim(m_sirskData(intRow).MAIL)
-                        .Cells(intRow, COL_URL).Text = Trim(m_sirskData(intRow).URL)
-                        .Cells(intRow, COL_BIKOU).Text = Trim(m_sirskData(intRow).BIKOU)
-                        .Cells(intRow, COL_BIKOU2).Text = Trim(m_sirskData(intRow).BIKOU2)
-                        .Cells(intRow, COL_BIKOU3).Text = Trim(m_sirskData(intRow).BIKOU3)
+                        .Cells(intRow, enmCol.PostNo).Text = Trim(m_sirskData(intRow).POST_NO)
+                        .Cells(intRow, enmCol.Adr1).Text = Trim(m_sirskData(intRow).ADR1)
+                        .Cells(intRow, enmCol.Adr2).Text = Trim(m_sirskData(intRow).ADR2)
+                        .Cells(intRow, enmCol.Adr3).Text = Trim(m_sirskData(intRow).ADR3)
+                        .Cells(intRow, enmCol.Adr4).Text = Trim(m_sirskData(intRow).ADR4)
+                        .Cells(intRow, enmCol.Telno).Text = Trim(m_sirskData(intRow).TELNO)
+                        .Cells(intRow, enmCol.Faxno).Text = Trim(m_sirskData(intRow).FAXNO)
+                        .Cells(intRow, enmCol.Mail).Text = Trim(m_sirskData(intRow).MAIL)
+                        .Cells(intRow, enmCol.Url).Text = Trim(m_sirskData(intRow).URL)
+                        .Cells(intRow, enmCol.Bikou).Text = Trim(m_sirskData(intRow).BIKOU)
+                        .Cells(intRow, enmCol.Bikou2).Text = Trim(m_sirskData(intRow).BIKOU2)
+                        .Cells(intRow, enmCol.Bikou3).Text = Trim(m_sirskData(intRow).BIKOU3)
 
-                        .Cells(intRow, COL_SRKBN1).Text = Trim(m_sirskData(intRow).SIRSK_KBN1)
-                        .Cells(intRow, COL_SRKBN2).Text = Trim(m_sirskData(intRow).SIRSK_KBN2)
-                        .Cells(intRow, COL_SRKBN3).Text = Trim(m_sirskData(intRow).SIRSK_KBN3)
-                        .Cells(intRow, COL_SRKBN4).Text = Trim(m_sirskData(intRow).SIRSK_KBN4)
-                        .Cells(intRow, COL_SRKBN5).Text = Trim(m_sirskData(intRow).SIRSK_KBN5)
+                        .Cells(intRow, enmCol.SirskKbn1).Text = Trim(m_sirskData(intRow).SIRSK_KBN1)
+                        .Cells(intRow, enmCol.SirskKbn2).Text = Trim(m_sirskData(intRow).SIRSK_KBN2)
+                        .Cells(intRow, enmCol.SirskKbn3).Text = Trim(m_sirskData(intRow).SIRSK_KBN3)
+                        .Cells(intRow, enmCol.SirskKbn4).Text = Trim(m_sirskData(intRow).SIRSK_KBN4)
+                        .Cells(intRow, enmCol.SirskKbn5).Text = Trim(m_sirskData(intRow).SIRSK_KBN5)
 
-                        .Cells(intRow, COL_JIGYOU).Text = Trim(m_sirskData(intRow).JIGYOU_CD)
-                        .Cells(intRow, COL_JIGYOU_RM).Text = Trim(m_sirskData(intRow).JIGYOU_RM)
-                        .Cells(intRow, COL_SIRSK_BNR_CD1).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD1)
-                        .Cells(intRow, COL_SIRSK_BNR_NM1).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM1)
-                        .Cells(intRow, COL_SIRSK_BNR_CD2).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD2)
-                        .Cells(intRow, COL_SIRSK_BNR_NM2).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM2)
-                        .Cells(intRow, COL_SIRSK_BNR_CD3).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD3)
-                        .Cells(intRow, COL_SIRSK_BNR_NM3).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM3)
-                        .Cells(intRow, COL_SIRSK_BNR_CD4).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD4)
-                        .Cells(intRow, COL_SIRSK_BNR_NM4).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM4)
-                        .Cells(intRow, COL_SIRSK_BNR_CD5).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD5)
-                        .Cells(intRow, COL_SIRSK_BNR_NM5).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM5)
-                        .Cells(intRow, COL_EIG_TNT_CD).Text = Trim(m_sirskData(intRow).EIG_TNT_CD)
-                        .Cells(intRow, COL_EIG_TNT_RM).Text = Trim(m_sirskData(intRow).EIG_TNT_RM)
+                        .Cells(intRow, enmCol.JigyouCd).Text = Trim(m_sirskData(intRow).JIGYOU_CD)
+                        .Cells(intRow, enmCol.JigyouRm).Text = Trim(m_sirskData(intRow).JIGYOU_RM)
+                        .Cells(intRow, enmCol.SirskBnrCd1).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD1)
+                        .Cells(intRow, enmCol.SirskBnrNm1).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM1)
+                        .Cells(intRow, enmCol.SirskBnrCd2).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD2)
+                        .Cells(intRow, enmCol.SirskBnrNm2).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM2)
+                        .Cells(intRow, enmCol.SirskBnrCd3).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD3)
+                        .Cells(intRow, enmCol.SirskBnrNm3).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM3)
+                        .Cells(intRow, enmCol.SirskBnrCd4).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD4)
+                        .Cells(intRow, enmCol.SirskBnrNm4).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM4)
+                        .Cells(intRow, enmCol.SirskBnrCd5).Text = Trim(m_sirskData(intRow).SIRSK_BNR_CD5)
+                        .Cells(intRow, enmCol.SirskBnrNm5).Text = Trim(m_sirskData(intRow).SIRSK_BNR_NM5)
+                        .Cells(intRow, enmCol.EigTntCd).Text = Trim(m_sirskData(intRow).EIG_TNT_CD)
+                        .Cells(intRow, enmCol.EigTntRm).Text = Trim(m_sirskData(intRow).EIG_TNT_RM)
 
-                        .Cells(intRow, COL_SIRSK_SYBT).Text = CStr(m_sirskData(intRow).SIRSK_SYUBETU)
-                        .Cells(intRow, COL_SIRSK_SYBT_hyouji).Text = GetValListNm(m_listSirskSyubetu, CInt(m_sirskData(intRow).SIRSK_SYUBETU))
+                        .Cells(intRow, enmCol.SirskSyubetu).Text = CStr(m_sirskData(intRow).SIRSK_SYUBETU)
+                        .Cells(intRow, enmCol.SirskSyubetuNm).Text = GetValListNm(m_listSirskSyubetu, CInt(m_sirskData(intRow).SIRSK_SYUBETU))
 
-                        .Cells(intRow, COL_TIKU_CD).Text = Trim(m_sirskData(intRow).TIKU_CD)
-                        .Cells(intRow, COL_TIKU_RM).Text = Trim(m_sirskData(intRow).TIKU_NM)
+                        .Cells(intRow, enmCol.TikuCd).Text = Trim(m_sirskData(intRow).TIKU_CD)
+                        .Cells(intRow, enmCol.TikuNm).Text = Trim(m_sirskData(intRow).TIKU_NM)
 
-                        .Cells(intRow, COL_OYA_FL).Text = CStr(m_sirskData(intRow).OYA_FL)
+                        .Cells(intRow, enmCol.OyaFl).Text = CStr(m_sirskData(intRow).OYA_FL)
 
-                        .Cells(intRow, COL_OYA_FL_hyouji).Text = GetValListNm(m_listSihSiyoKbn, CInt(m_sirskData(intRow).OYA_FL))
-                        .Cells(intRow, COL_SIHSK_CD).Text = Trim(m_sirskData(intRow).SIHSK_CD)
+                        .Cells(intRow, enmCol.OyaFlNm).Text = GetValListNm(m_listSihSiyoKbn, CInt(m_sirskData(intRow).OYA_FL))
+                        .Cells(intRow, enmCol.SihskCd).Text = Trim(m_sirskData(intRow).SIHSK_CD)
 
                         ' SIME_TYPE and the SIME_YMD columns are stored through Value rather than
                         ' Text, so the cell keeps the data value instead of a string.
-                        .Cells(intRow, COL_SIME_TYPE).Value = m_sirskData(intRow).SIME_TYPE
+                        .Cells(intRow, enmCol.SimeType).Value = m_sirskData(intRow).SIME_TYPE
                         '20170516
                         '締日区分の分解
-                        .Cells(intRow, COL_KAISYU_CD_TUDO).Text = m_sirskData(intRow).KAISYU_CD_TUDO.Trim
-                        .Cells(intRow, COL_KAISYU_NM_TUDO).Text = m_sirskData(intRow).KAISYU_NM_TUDO.Trim
+                        .Cells(intRow, enmCol.KaisyuCdTudo).Text = m_sirskData(intRow).KAISYU_CD_TUDO.Trim
+                        .Cells(intRow, enmCol.KaisyuNmTudo).Text = m_sirskData(intRow).KAISYU_NM_TUDO.Trim
 
-                        .Cells(intRow, COL_SIME_YMD1).Value = m_sirskData(intRow).SIME_YMD1
-                        .Cells(intRow, COL_KAISYU_CD1).Text = m_sirskData(intRow).KAISYU_CD1.Trim
-                        .Cells(intRow, COL_KAISYU_NM1).Text = m_sirskData(intRow).KAISYU_NM1.Trim
+                        .Cells(intRow, enmCol.SimeYmd1).Value = m_sirskData(intRow).SIME_YMD1
+                        .Cells(intRow, enmCol.KaisyuCd1).Text = m_sirskData(intRow).KAISYU_CD1.Trim
+                        .Cells(intRow, enmCol.KaisyuNm1).Text = m_sirskData(intRow).KAISYU_NM1.Trim
 
-                        .Cells(intRow, COL_SIME_YMD2).Value = m_sirskData(intRow).SIME_YMD2
-                        .Cells(intRow, COL_KAISYU_CD2).Text = m_sirskData(intRow).KAISYU_CD2.Trim
-                        .Cells(intRow, COL_KAISYU_NM2).Text = m_sirskData(intRow).KAISYU_NM2.Trim
+                        .Cells(intRow, enmCol.SimeYmd2).Value = m_sirskData(intRow).SIME_YMD2
+                        .Cells(intRow, enmCol.KaisyuCd2).Text = m_sirskData(intRow).KAISYU_CD2.Trim
+                        .Cells(intRow, enmCol.KaisyuNm2).Text = m_sirskData(intRow).KAISYU_NM2.Trim
 
-                        .Cells(intRow, COL_SIME_YMD3).Value = m_sirskData(intRow).SIME_YMD3
-                        .Cells(intRow, COL_KAISYU_CD3).Text = m_sirskData(intRow).KAISYU_CD3.Trim
-                        .Cells(intRow, COL_KAISYU_NM3).Text = m_sirskData(intRow).KAISYU_NM3.Trim
+                        .Cells(intRow, enmCol.SimeYmd3).Value = m_sirskData(intRow).SIME_YMD3
+                        .Cells(intRow, enmCol.KaisyuCd3).Text = m_sirskData(intRow).KAISYU_CD3.Trim
+                        .Cells(intRow, enmCol.KaisyuNm3).Text = m_sirskData(intRow).KAISYU_NM3.Trim
 
-                        .Cells(intRow, COL_SIME_TYPE_HYOUJI).Text = Me.CreateSimeTypeString(intRow)
+                        .Cells(intRow, enmCol.SimeTypeNm).Text = Me.CreateSimeTypeString(intRow)
 
-                        .Cells(intRow, COL_TAX_PROC_FL).Text = CStr(m_sirskData(intRow).TAX_PROC_FL)
-                        .Cells(intRow, COL_TAX_PROC_FL_HYOUJI).Text = GetValListNm(m_listTaxProcFl, CInt(m_sirskData(intRow).TAX_PROC_FL))
+                        .Cells(intRow, enmCol.TaxProcFl).Text = CStr(m_sirskData(intRow).TAX_PROC_FL)
+                        .Cells(intRow, enmCol.TaxProcFlNm).Text = GetValListNm(m_listTaxProcFl, CInt(m_sirskData(intRow).TAX_PROC_FL))
 
-                        .Cells(intRow, COL_TAX_HSU_FL).Text = CStr(m_sirskData(intRow).TAX_HSU_FL)
-                        .Cells(intRow, COL_TAX_HSU_FL_HYOUJI).Text = GetValListNm(m_listTaxHsuFl, CInt(m_sirskData(intRow).TAX_HSU_FL))
+                        .Cells(intRow, enmCol.TaxHsuFl).Text = CStr(m_sirskData(intRow).TAX_HSU_FL)
+                        .Cells(intRow, enmCol.TaxHsuFlNm).Text = GetValListNm(m_listTaxHsuFl, CInt(m_sirskData(intRow).TAX_HSU_FL))
 
-                        .Cells(intRow, COL_KNG_HSU_FL).Text = CStr(m_sirskData(intRow).KNG_HSU_FL)
-                        .Cells(intRow, COL_KNG_HSU_FL_HYOUJI).Text = GetValListNm(m_listKngHsuFL, CInt(m_sirskData(intRow).KNG_HSU_FL))
+                        .Cells(intRow, enmCol.KngHsuFl).Text = CStr(m_sirskData(intRow).KNG_HSU_FL)
+                        .Cells(intRow, enmCol.KngHsuFlNm).Text = GetValListNm(m_listKngHsuFL, CInt(m_sirskData(intRow).KNG_HSU_FL))
 
-                        .Cells(intRow, COL_TKA_SYURUI).Text = CStr(m_sirskData(intRow).TKA_SYURUI)
-                        .Cells(intRow, COL_TKA_SYURUI_hyouji).Text = GetValListNm(m_listTkaSyurui, CInt(m_sirskData(intRow).TKA_SYURUI))
+                        .Cells(intRow, enmCol.TkaSyurui).Text = CStr(m_sirskData(intRow).TKA_SYURUI)
+                        .Cells(intRow, enmCol.TkaSyuruiNm).Text = GetValListNm(m_listTkaSyurui, CInt(m_sirskData(intRow).TKA_SYURUI))
 
-                        .Cells(intRow, COL_TKA_KAKERATE).Value = m_sirskData(intRow).TKA_KAKE_RATE
-                        .Cells(intRow, COL_GOTANTOU).Text = Trim(m_sirskData(intRow).GOTANTOU)
+                        .Cells(intRow, enmCol.TkaKakeRate).Value = m_sirskData(intRow).TKA_KAKE_RATE
+                        .Cells(intRow, enmCol.Gotantou).Text = Trim(m_sirskData(intRow).GOTANTOU)
 
-                        .Cells(intRow, COL_TESUURYO_FL).Text = CStr(m_sirskData(intRow).TESUURYO_FL)
-                        .Cells(intRow, COL_TESUURYO_FL_HYOUJI).Text = GetValListNm(m_listTesuuryoFl, CInt(m_sirskData(intRow).TESUURYO_FL))
+                        .Cells(intRow, enmCol.TesuuryoFl).Text = CStr(m_sirskData(intRow).TESUURYO_FL)
+                        .Cells(intRow, enmCol.TesuuryoFlNm).Text = GetValListNm(m_listTesuuryoFl, CInt(m_sirskData(intRow).TESUURYO_FL))
 
-                        .Cells(intRow, COL_TEGATA).Value = m_sirskData(intRow).TEGATA_SITE
-                        .Cells(intRow, COL_KOZA_CD).Text = Trim(m_sirskData(intRow).KOZA_CD)
-                        .Cells(intRow, COL_KOZA_NM).Text = Trim(m_sirskData(intRow).KOZA_NM)
-
-
-                        .Cells(intRow, COL_SOUSAI_TOKSK_CD).Text = Trim(m_sirskData(intRow).SOUSAI_TOKSK_CD)
-                        .Cells(intRow, COL_SOUSAI_TOKSK_RM).Text = Trim(m_sirskData(intRow).SOUSAI_TOKSK_RM)
-                        .Cells(intRow, COL_YAYOI_HJO).Text = m_sirskData(intRow).YAYOI_HJO
-                        .Cells(intRow, COL_BUGYO_TORISK).Text = Trim(m_sirskData(intRow).BUGYO_TORISK)
-                        .Cells(intRow, COL_DAIJIN_HJO).Text = m_sirskData(intRow).DAIJIN_HJO
-
-                        .Cells(intRow, COL_SIYO_KBN).Text = CStr(m_sirskData(intRow).SIYO_KBN)
-                        .Cells(intRow, COL_SIYO_KBN_hyouji).Text = GetValListNm(m_listSiyoKbn, CInt(m_sirskData(intRow).SIYO_KBN))
-
-                        .Cells(intRow, COL_FB_FL).Text = CStr(m_sirskData(intRow).FB_FL)
-                        .Cells(intRow, COL_FB_FL_HYOUJI).Text = GetValListNm(m_listFbFl, CInt(m_sirskData(intRow).FB_FL))
-
-                        .Cells(intRow, COL_FB_BANK_CD).Text = Trim(m_sirskData(intRow).FB_BANK_CD)
-                        .Cells(intRow, COL_FB_BANK_NM).Text = Trim(m_sirskData(intRow).FB_BANK_NM)
-                        .Cells(intRow, COL_FB_BANK_KN).Text = Trim(m_sirskData(intRow).FB_BANK_KN)
-                        .Cells(intRow, COL_FB_SITEN_CD).Text = Trim(m_sirskData(intRow).FB_SITEN_CD)
-                        .Cells(intRow, COL_FB_SITEN_NM).Text = Trim(m_sirskData(intRow).FB_SITEN_NM)
-                        .Cells(intRow, COL_FB_SITEN_KN).Text = Trim(m_sirskData(intRow).FB_SITEN_KN)
-                        .Cells(intRow, COL_FB_KOZA_NO).Text = Trim(m_sirskData(intRow).FB_KOZA_NO)
-
-                        .Cells(intRow, COL_FB_KOZA_SYU).Text = CStr(m_sirskData(intRow).FB_KOZA_SYU)
-                        .Cells(intRow, COL_FB_KOZA_SYU_hyouji).Text = GetValListNm(m_listFbKozaSyu, CInt(m_sirskData(intRow).FB_KOZA_SYU))
-
-                        .Cells(intRow, COL_FB_KOZA_KN).Text = Trim(m_sirskData(intRow).FB_KOZA_KN)
-
-                        .Cells(intRow, COL_FB_TAKO_FL).Text = CStr(m_sirskData(intRow).FB_TAKO_FL)
-                        .Cells(intRow, COL_FB_TAKO_FL_HYOUJI).Text = GetValListNm(m_listFbTakoFl, CInt(m_sirskData(intRow).FB_TAKO_FL))
-
-                        .Cells(intRow, COL_FB_TESURYO_FL).Text = CStr(m_sirskData(intRow).FB_TESURYO_FL)
-                        .Cells(intRow, COL_FB_TESURYO_FL_HYOUJI).Text = GetValListNm(m_listFbTesuryoFl, CInt(m_sirskData(intRow).FB_TESURYO_FL))
-
-                        .Cells(intRow, COL_FB_TESURYO).Value = CStr(m_sirskData(intRow).FB_TESURYO)
-                        .Cells(intRow, COL_FB_FURI_HOU_FL).Text = CStr(m_sirskData(intRow).FB_FURI_HOU_FL)
-                        .Cells(intRow, COL_FB_FURI_HOU_FL_HYOUJI).Text = GetValListNm(m_listFbFuriHouFl, CInt(m_sirskData(intRow).FB_FURI_HOU_FL))
+                        .Cells(intRow, enmCol.TegataSite).Value = m_sirskData(intRow).TEGATA_SITE
+                        .Cells(intRow, enmCol.KozaCd).Text = Trim(m_sirskData(intRow).KOZA_CD)
+                        .Cells(intRow, enmCol.KozaNm).Text = Trim(m_sirskData(intRow).KOZA_NM)
 
 
-                        .Cells(intRow, COL_SEIQ_SIM_YMD).Text = Me.CreateSeiqSimString(m_sirskData(intRow).SHA_SIM_YMD, m_sirskData(intRow).SHA_FL)
+                        .Cells(intRow, enmCol.SousaiTokskCd).Text = Trim(m_sirskData(intRow).SOUSAI_TOKSK_CD)
+                        .Cells(intRow, enmCol.SousaiTokskRm).Text = Trim(m_sirskData(intRow).SOUSAI_TOKSK_RM)
+                        .Cells(intRow, enmCol.YayoiHjo).Text = m_sirskData(intRow).YAYOI_HJO
+                        .Cells(intRow, enmCol.BugyoTorisk).Text = Trim(m_sirskData(intRow).BUGYO_TORISK)
+                        .Cells(intRow, enmCol.DaijinHjo).Text = m_sirskData(intRow).DAIJIN_HJO
 
-                        .Cells(intRow, COL_TRK_YMD).Text = m_sirskData(intRow).TRK_YMD
-                        .Cells(intRow, COL_MNT_YMD).Text = m_sirskData(intRow).MNT_YMD
-                        .Cells(intRow, COL_INPMAN).Text = m_sirskData(intRow).INPMAN
-                        .Cells(intRow, COL_CNTER).Value = m_sirskData(intRow).CNTER
+                        .Cells(intRow, enmCol.SiyoKbn).Text = CStr(m_sirskData(intRow).SIYO_KBN)
+                        .Cells(intRow, enmCol.SiyoKbnNm).Text = GetValListNm(m_listSiyoKbn, CInt(m_sirskData(intRow).SIYO_KBN))
+
+                        .Cells(intRow, enmCol.FbFl).Text = CStr(m_sirskData(intRow).FB_FL)
+                        .Cells(intRow, enmCol.FbFlNm).Text = GetValListNm(m_listFbFl, CInt(m_sirskData(intRow).FB_FL))
+
+                        .Cells(intRow, enmCol.FbBankCd).Text = Trim(m_sirskData(intRow).FB_BANK_CD)
+                        .Cells(intRow, enmCol.FbBankNm).Text = Trim(m_sirskData(intRow).FB_BANK_NM)
+                        .Cells(intRow, enmCol.FbBankKn).Text = Trim(m_sirskData(intRow).FB_BANK_KN)
+                        .Cells(intRow, enmCol.FbSitenCd).Text = Trim(m_sirskData(intRow).FB_SITEN_CD)
+                        .Cells(intRow, enmCol.FbSitenNm).Text = Trim(m_sirskData(intRow).FB_SITEN_NM)
+                        .Cells(intRow, enmCol.FbSitenKn).Text = Trim(m_sirskData(intRow).FB_SITEN_KN)
+                        .Cells(intRow, enmCol.FbKozaNo).Text = Trim(m_sirskData(intRow).FB_KOZA_NO)
+
+                        .Cells(intRow, enmCol.FbKozaSyu).Text = CStr(m_sirskData(intRow).FB_KOZA_SYU)
+                        .Cells(intRow, enmCol.FbKozaSyuNm).Text = GetValListNm(m_listFbKozaSyu, CInt(m_sirskData(intRow).FB_KOZA_SYU))
+
+                        .Cells(intRow, enmCol.FbKozaKn).Text = Trim(m_sirskData(intRow).FB_KOZA_KN)
+
+                        .Cells(intRow, enmCol.FbTakoFl).Text = CStr(m_sirskData(intRow).FB_TAKO_FL)
+                        .Cells(intRow, enmCol.FbTakoFlNm).Text = GetValListNm(m_listFbTakoFl, CInt(m_sirskData(intRow).FB_TAKO_FL))
+
+                        .Cells(intRow, enmCol.FbTesuryoFl).Text = CStr(m_sirskData(intRow).FB_TESURYO_FL)
+                        .Cells(intRow, enmCol.FbTesuryoFlNm).Text = GetValListNm(m_listFbTesuryoFl, CInt(m_sirskData(intRow).FB_TESURYO_FL))
+
+                        .Cells(intRow, enmCol.FbTesuryo).Value = CStr(m_sirskData(intRow).FB_TESURYO)
+                        .Cells(intRow, enmCol.FbFuriHouFl).Text = CStr(m_sirskData(intRow).FB_FURI_HOU_FL)
+                        .Cells(intRow, enmCol.FbFuriHouFlNm).Text = GetValListNm(m_listFbFuriHouFl, CInt(m_sirskData(intRow).FB_FURI_HOU_FL))
+
+
+                        .Cells(intRow, enmCol.ShaSimYmd).Text = Me.CreateSeiqSimString(m_sirskData(intRow).SHA_SIM_YMD, m_sirskData(intRow).SHA_FL)
+
+                        .Cells(intRow, enmCol.TrkYmd).Text = m_sirskData(intRow).TRK_YMD
+                        .Cells(intRow, enmCol.MntYmd).Text = m_sirskData(intRow).MNT_YMD
+                        .Cells(intRow, enmCol.Inpman).Text = m_sirskData(intRow).INPMAN
+                        .Cells(intRow, enmCol.Cnter).Value = m_sirskData(intRow).CNTER
 
                     Next
                     ' On failure this leaves without calling SubChangeMode, so the mode stays as
@@ -312,18 +312,18 @@ Partial Public Class FRM_M42_001
                 Call Me.SetCurrentName(.ActiveRowIndex)
             End With
             ' Scrolling to the top-left first resets the horizontal position, so the later move to
-            ' COL_DELCHK shows row 0 from the left edge.
+            ' enmCol.DelBtn shows row 0 from the left edge.
             Me.spdMaster.ActiveSheet.SetActiveCell(0, spdMaster.ActiveSheet.FrozenColumnCount)
             Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Top, FarPoint.Win.Spread.HorizontalPosition.Left)    'タイトル行にカレントを移動
-            Call Me.spdMaster.ActiveSheet.SetActiveCell(0, COL_DELCHK)     'カーソルをアクティブにする
+            Call Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)     'カーソルをアクティブにする
 
 
 
             Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
 
-            Call ShowEditor(0, COL_DELCHK)
+            Call ShowEditor(0, enmCol.DelBtn)
 
-            Call Me.ShowSetumei(0, COL_DELCHK)
+            Call Me.ShowSetumei(0, enmCol.DelBtn)
             Call Me.SubChangeMode(MyMode.ItiranInit)
 
         Catch ex As Exception
@@ -410,7 +410,7 @@ Partial Public Class FRM_M42_001
                         ' Answering No keeps the data. The editor returns to the last cell, or to
                         ' the code column of row 0 when there is no current row.
                         If m_curRow < 0 Then
-                            Call ShowEditor(0, COL_CD)
+                            Call ShowEditor(0, enmCol.Cd)
                         Else
                             Call ShowEditor(m_curRow, m_curCol)
                         End If
@@ -421,13 +421,13 @@ Partial Public Class FRM_M42_001
                     Me.spdMaster.ActiveSheet.RowCount = 0
                     Call SpdAddRow()
                     ' The active cell first moves to the column after the frozen ones and is
-                    ' shown, then moves to COL_DELCHK. This brings the scrolled area back before
+                    ' shown, then moves to enmCol.DelBtn. This brings the scrolled area back before
                     ' the check column is activated.
                     Me.spdMaster.ActiveSheet.SetActiveCell(0, Me.spdMaster.ActiveSheet.FrozenColumnCount + 1)     'カーソルをアクティブにする
                     Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
-                    Me.spdMaster.ActiveSheet.SetActiveCell(0, COL_DELCHK)     'カーソルをアクティブにする
+                    Me.spdMaster.ActiveSheet.SetActiveCell(0, enmCol.DelBtn)     'カーソルをアクティブにする
                     Me.spdMaster.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
-                    Call ShowEditor(0, COL_DELCHK)
+                    Call ShowEditor(0, enmCol.DelBtn)
                     Me.lblSetumei.Text = ""
                     Me.lblCurrentName.Text = ""
                     Me.txtJoken.Text = ""
@@ -500,9 +500,9 @@ Partial Public Class FRM_M42_001
                     If Me.spdMaster.ActiveSheet.RowCount > Me.m_curRow And Me.m_curRow >= 0 Then
 
                         ' The switch is logged with the supplier code before the panel is shown.
-                        FK01.FK01_WriteOpeLog("個別表示", "仕入先コード: " & SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, Me.m_curRow, Me.COL_CD))
+                        FK01.FK01_WriteOpeLog("個別表示", "仕入先コード: " & SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, Me.m_curRow, enmCol.Cd))
 
-                        Call ShowKobetuPanel(SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, Me.m_curRow, Me.COL_CD))
+                        Call ShowKobetuPanel(SpdComm.GetCellValue_String(Me.spdMaster.ActiveSheet, Me.m_curRow, enmCol.Cd))
                     Else
                         Call ShowKobetuPanel("")
                     End If

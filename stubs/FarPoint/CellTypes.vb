@@ -8,6 +8,11 @@ Imports System.Globalization
 Namespace FarPoint.Win.Spread.CellType
     <Serializable>
     Public MustInherit Class BaseCellType
+        ''' <summary>The cell type's own name, e.g. "CurrencyCellType" (the Excel export tells number cells by it).</summary>
+        Public Overrides Function ToString() As String
+            Return Me.GetType().Name
+        End Function
+
         ''' <summary>The text the cell shows for a value.</summary>
         Public Overridable Function Format(value As Object) As String
             Return If(value Is Nothing, "", Convert.ToString(value))

@@ -202,7 +202,9 @@ def build_columns(desc, rows, names, catalog):
             name = None
             if isinstance(names, dict):
                 name = names.get(d.name)
-            if name is None and meta:
+            # the table's spelling only where the output keeps the table column's name
+            # (SELECT WK.* over a subquery reports the source column even under an alias)
+            if name is None and meta and meta[0].lower() == d.name:
                 name = meta[0]
             if name is None:
                 name = d.name
