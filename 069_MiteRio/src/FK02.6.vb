@@ -23,6 +23,7 @@ Partial Public Module FK02
         Public SIME_YMD2 As Integer  '取_請求締日
         Public KAISYU_CD2 As String  '取_請求回収CD2
         Public SIME_YMD3 As Integer  '取_請求締日
+        Public SEIQ_KAKUTEI_YMD As String '取_請求確定年月日
         Public KAISYU_CD3 As String  '取_請求回収CD3
         Public CHUKET_MD As String  '取_中決算月度
         Public CHUKET_KAISYU_CD As String  '取_中決算回収CD
@@ -57,6 +58,7 @@ Partial Public Module FK02
             Me.SEQSK_NM1 = ""
             Me.SEQSK_NM2 = ""
             Me.SEQSK_RM = ""
+            Me.SEIQ_KAKUTEI_YMD = ""
             Me.SIME_TYPE = FKDef.genmSimeType.Tuki
             Me.KAISYU_CD_TUDO = ""
             Me.SIME_YMD1 = 0

@@ -460,6 +460,7 @@ Partial Public Module FK02
         PO_TokskRec.SIME_YMD2 = CInt(PI_dtRow("SIME_YMD2"))
         PO_TokskRec.KAISYU_CD2 = CStr(PI_dtRow("KAISYU_CD2")).Trim
         PO_TokskRec.SIME_YMD3 = CInt(PI_dtRow("SIME_YMD3"))
+        If PI_dtRow.Table.Columns.Contains("SEIQ_KAKUTEI_YMD") AndAlso Not IsDBNull(PI_dtRow("SEIQ_KAKUTEI_YMD")) Then PO_TokskRec.SEIQ_KAKUTEI_YMD = CStr(PI_dtRow("SEIQ_KAKUTEI_YMD")).Trim
         PO_TokskRec.KAISYU_CD3 = CStr(PI_dtRow("KAISYU_CD3")).Trim
         PO_TokskRec.CHUKET_MD = CStr(PI_dtRow("CHUKET_MD")).Trim
         PO_TokskRec.CHUKET_KAISYU_CD = CStr(PI_dtRow("CHUKET_KAISYU_CD")).Trim

@@ -26,6 +26,8 @@ Public Class FRM_C22_001
     ''' slot before the box changes.
     ''' </summary>
     Private m_prevRad As System.Windows.Forms.RadioButton = Nothing
+    Private m_filePath(enmTaisyo.EndList - 1) As String
+    Private m_RadSyori(enmTaisyo.EndList - 1) As System.Windows.Forms.RadioButton
 
     Public Sub New()
 
@@ -864,7 +866,7 @@ Public Class FRM_C22_001
                 Dim iRtn As Integer
                 Dim typFK03Jyu As List(Of FK03Jyu.gtypFK03Jyu)
                 Dim typFK03Uri As List(Of FK03Uri.gtypFK03Uri)
-                Dim typFK03Htu As List(Of FK03Htu.gtypFK03Htu)
+                Dim typFK03Htu As List(Of FK03Htu.HtuRecord)
                 Dim typFK03Sir As List(Of FK03Sir.gtypFK03Sir)
                 Select Case True Or
                          Not True
@@ -911,7 +913,7 @@ Public Class FRM_C22_001
                             Call FK03Htu.m_SansyoForm.Dispose()
                             FK03Htu.m_SansyoForm = Nothing
                         End If
-                        typFK03Htu = New List(Of FK03Htu.gtypFK03Htu)
+                        typFK03Htu = New List(Of FK03Htu.HtuRecord)
                         iRtn = FK03Htu.ShowSansyo(Me, typFK03Htu, FK03Htu.genmFK03InitialCond_NyuukaFl.Mi, False, False, FK03Htu.genmFK03HtuInitialCond_LogData.OutOfUse)
                         Call FK01_FncToTopGamen(Me.Handle, "")
                         If iRtn = 0 Then
@@ -1075,7 +1077,7 @@ Public Class FRM_C22_001
                 ' throws when the target exists.
                 Dim strFileNm As String = System.IO.Path.GetFileNameWithoutExtension(txtFilePath.Text)
                 Dim fInfo As New System.IO.FileInfo(txtFilePath.Text)
-                Dim strBakPath As String = fInfo.Directory.FullName & "\" & strFileNm & "_bak.txt"
+                Dim strBakPath As String = System.IO.Path.Combine(fInfo.Directory.FullName, strFileNm & "_bak.txt")
                 If System.IO.File.Exists(strBakPath) Then
                     System.IO.File.Delete(strBakPath)
                 End If

@@ -145,7 +145,7 @@ Partial Module HtuBodyImport
                 ' A negative KazeiLstIdx skips the tax classification and effective date checks.
                 If CType(PO_newRow("KazeiLstIdx"), Integer) >= 0 Then
                     '課税区分は仕入の条件
-                    If g_KazeiLst(CType(PO_newRow("KazeiLstIdx"), Integer)).KazeiMst.ZEIBUN <> FKDef.genmZeibun.Sirire Then
+                    If g_KazeiLst(CType(PO_newRow("KazeiLstIdx"), Integer)).KazeiMst.ZEIBUN <> FKDef.genmZeibun.Sir Then
                         SlipImportHelpers.AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "課税区分コードが不正です。課税区分分類が「仕入」の課税区分を指定してください。")
                         PO_blnErrFlg = True
                     End If
@@ -178,7 +178,7 @@ Partial Module HtuBodyImport
                 ' requirement is Need.
                 Case "010", "012", "020", "022", "030", "032"
                     If CType(PO_newRow("HinLstIdx"), Integer) >= 0 Then
-                        If g_HinLst(CType(PO_newRow("HinLstIdx"), Integer)).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
+                        If g_HinLst(CType(PO_newRow("HinLstIdx"), Integer)).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                             If PO_newRow("SOUKO_CD").ToString = "" Then
                                 SlipImportHelpers.AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "在庫管理要の商品は倉庫の指定が必須です。")
                                 PO_blnErrFlg = True

@@ -43,13 +43,13 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.genmNyuukaFl.Mi          '入荷フラグ
 
             '------------------------------------------------------------------------' 在庫用品の場合に、倉庫を反映させる
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
                 ' A negative HinLstIdx means the product has no master entry. In that case neither
                 ' warehouse nor unit weight is taken, and both keep the values Initialize left.
-                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need) Then
+                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) Then
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString().Trim()    '倉庫コード
                 End If
             End If
@@ -225,11 +225,11 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.genmNyuukaFl.Mi          '入荷フラグ
 
             '------------------------------------------------------------------------' 在庫用品の場合に、倉庫を反映させる
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
-                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need) Then
+                If (SlipImportHelpers.g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need) Then
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString().Trim()    '倉庫コード
                 End If
             End If
@@ -365,7 +365,7 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.genmNyuukaFl.Mi          '入荷フラグ
 
             ' SOUKO_CD is never assigned in this builder, so it keeps the value Initialize left
             ' even for stock-managed items.
@@ -508,7 +508,7 @@ Partial Module HtuBodyImport
             PO_BdStruct.JDATA_NO = 0                                    '受注伝票№
             PO_BdStruct.JYU_NO = ""                                     '受注№
             PO_BdStruct.JMEI_SEQ = 0                                    '受注明細SEQ(HMEI_SEQ)
-            PO_BdStruct.NYUUKA_FL = FKDef.ReceiptFlag.Mi          '入荷フラグ
+            PO_BdStruct.NYUUKA_FL = FKDef.genmNyuukaFl.Mi          '入荷フラグ
             PO_BdStruct.SOUKO_CD = ""                                   '倉庫コード
             PO_BdStruct.HIN_CD = ""                                     '品名コード
 

@@ -435,7 +435,7 @@ Partial Module HtuBodyImport
 
             ' A result above RTN_OK leaves g_sHinSyuCd_Zei empty and the import goes on; only a
             ' result below RTN_OK aborts with -255.
-            wrkRtn = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            wrkRtn = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If wrkRtn = RTN_OK Then
 
                 '商品種別のキーコード（消費税）→ 発注コードに付け替え

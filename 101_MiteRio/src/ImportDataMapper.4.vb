@@ -74,7 +74,7 @@ Partial Module ImportDataMapper
                 ' Staff is taken from the supplier only in this input mode; otherwise staff,
                 ' section and business come from the global input values, even if no supplier
                 ' was found.
-                If gunyINP_TAN_KBN = FkBaseConst.enmUnyINP_TAN_KBN.Siir Then
+                If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then
                     If CInt(PO_newRow("SirskLstIdx")) >= 0 Then
                         PO_newRow("TAN_CD") = g_SirskLst(CInt(PO_newRow("SirskLstIdx"))).SirskMst.EIG_TNT_CD
                         lngRtn = SlipImportHelpers.AddToTanLst(PO_newRow("TAN_CD").ToString, SlipImportHelpers.g_TanLst, wrk_TanLstIdx, PO_ImpErrLst, PI_Row, "仕入先マスタの", PO_ErrMsg)

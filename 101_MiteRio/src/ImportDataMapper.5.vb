@@ -206,7 +206,7 @@ Partial Module ImportDataMapper
                     '仕入系伝区の場合
 
                     If (CInt(PO_newRow("HinLstIdx")) >= 0) Then
-                        If (g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.ZAIKO_YOUHI = InventoryRequirement.Need) Then
+                        If (g_HinLst(CInt(PO_newRow("HinLstIdx"))).HinMst.ZAIKO_YOUHI = genmZaikoYouhi.Need) Then
                             If (PO_newRow("SOUKO_CD").ToString = "") Then
                                 '在庫管理要の商品で倉庫が指定されていない場合
 

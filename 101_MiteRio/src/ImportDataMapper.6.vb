@@ -254,7 +254,7 @@ Partial Module ImportDataMapper
             PO_BdStruct.UMEI_SEQ = 0
 
             ' 倉庫コード
-            If CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
+            If CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                 ' A warehouse is set only for items whose master requires inventory. Otherwise
                 ' SOUKO_CD stays at its Initialize value.
                 PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim

@@ -71,7 +71,7 @@ Partial Module ImportDataMapper
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
                 ' A warehouse code is set only for items whose master requires inventory;
                 ' otherwise SOUKO_CD keeps the value Initialize gave it.
-                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
+                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim
                 End If
             End If

@@ -3,7 +3,6 @@ Option Explicit On
 Module ImportDataMapper
 
     Private m_OneErrMsg As MDL_C22_Main.gtypErrMsg
-    Private m_ImpErrLst As List(Of SlipImportHelpers.typImpErr)
 
 #Region "構造体"
     Private Structure typSimeYmd
@@ -129,7 +128,7 @@ Module ImportDataMapper
                     Dim strShaSimYmd As String
 
                     ' 支払先マスタチェック
-                    intRet = FK02.FK02_Search_Sihsk(lstSirHd(i).SIHSK_CD, False, FK02.UsageFilter.SiyoAll, "", 0, 0)
+                    intRet = FK02.FK02_Search_Sihsk(lstSirHd(i).SIHSK_CD, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
                     ' Only result 0 is checked. Any other search result skips the check and the
                     ' slip is still deleted.
                     Select Case intRet

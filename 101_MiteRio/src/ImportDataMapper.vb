@@ -481,7 +481,7 @@ Partial Module ImportDataMapper
             g_sHinSyuCd_Zei = ""
             ' A result of 0 means the tax item was found. A negative result aborts with -255. A
             ' positive result leaves g_sHinSyuCd_Zei empty and the import continues.
-            cnt = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            cnt = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If cnt = 0 Then
                 g_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_SIR
             ElseIf cnt < 0 Then

@@ -99,7 +99,7 @@ Partial Module MDL_C22_004_Uri
             '担当コード
             If Not IsKoumokuSelected("TAN_CD") Then
                 '得意先マスタの営業担当を使用
-                If gunyINP_TAN_KBN = FKCommon.genmINP_TAN_KBN.Cust Then
+                If gunyINP_TAN_KBN = FKDef.genmInpTanKbn.Master Then
                     If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
                         If g_TokskLst(CInt(PO_newRow("TokskLstIdx"))).TokskMst.EIG_TNT_CD.Trim <> "" Then
                             PO_newRow("TAN_CD") = g_TokskLst(CInt(PO_newRow("TokskLstIdx"))).TokskMst.EIG_TNT_CD

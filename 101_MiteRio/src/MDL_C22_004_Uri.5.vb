@@ -250,7 +250,7 @@ LOT_CHK_END:
             Select Case PO_newRow("DENKU_CD").ToString()
                 Case "510", "511", "520", "521", "530", "531"
                     If CInt(PO_newRow("HinLstIdx")) >= 0 Then
-                        If g_HinLst(PO_newRow("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
+                        If g_HinLst(PO_newRow("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                             If PO_newRow("SOUKO_CD").ToString() = "" Then
                                 AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "在庫管理要の商品は倉庫の指定が必須です。")
                                 PO_blnErrFlg = True

@@ -119,7 +119,7 @@ Partial Module MDL_C22_004_Uri
                 End If
 
                 PO_HdStruct.CNTER_Tok = -1
-                PO_HdStruct.KousinSiji = UpdateInstruction.Add
+                PO_HdStruct.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
             End If
 
             ' -50 means the error was recorded in m_ImpErrLst. An exception leaves the initial
@@ -176,7 +176,7 @@ Partial Module MDL_C22_004_Uri
             ' A warehouse is taken only for items that require inventory. Otherwise SOUKO_CD keeps
             ' its initialized value.
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
-                If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = InventoryRequirement.Need Then
+                If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = genmZaikoYouhi.Need Then
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim
                 End If
             End If
@@ -317,7 +317,7 @@ Partial Module MDL_C22_004_Uri
             ' UGSF_FL is set only when the item is found. Items costed at stock unit price get
             ' Zaiko, and all others get Uriage.
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
-                If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.GENKA_HOU = genmGenkaHou.ZaikoTnk Then
+                If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.GENKA_HOU = genmGenkaHou.StandardCost Then
                     PO_BdStruct.UGSF_FL = genmUgsFl.Zaiko
                 Else
                     PO_BdStruct.UGSF_FL = genmUgsFl.Uriage
@@ -377,7 +377,7 @@ Partial Module MDL_C22_004_Uri
                 ' unit price. Other methods use the imported GENTANKA only when that column is
                 ' selected, and otherwise use the HGEN price.
                 Select Case g_HinLst(PO_ImpData("HinLstIdx")).HinMst.GENKA_HOU
-                    Case genmGenkaHou.LastSir, genmGenkaHou.MovingAvg, genmGenkaHou.MonthAvg
+                    Case genmGenkaHou.LastSir, genmGenkaHou.SoukoMovingAvg, genmGenkaHou.MonthAvg
                         PO_BdStruct.GENTANKA = znTnk
                     Case Else
                         If IsKoumokuSelected("GENTANKA") Then
@@ -397,7 +397,7 @@ Partial Module MDL_C22_004_Uri
                 (CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_ImpData("HinLstIdx")).HinMst.GENKA_HOU = genmGenkaHou.MonthAvg) OrElse
                 (CInt(PO_ImpData("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_ImpData("HinLstIdx")).HinMst.GENKA_HOU = genmGenkaHou.LastSir) Then
                 'ロット使用品、倉庫別移動平均法、月別移動平均法、最終仕入なら計算する
-                If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.SUR, PO_BdStruct.JUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
+                If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.JUR, PO_BdStruct.SUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
                     AddToImpErrLst(m_ImpErrLst, PO_ImpData("RowIdxInTxtFile"), PO_ErrMsg)
                     bErrSet = True
                 End If
@@ -405,7 +405,7 @@ Partial Module MDL_C22_004_Uri
                 If IsKoumokuSelected("GEN_ZEIOFF") Then
                     PO_BdStruct.GEN_ZEIOFF = PO_ImpData("GEN_ZEIOFF")
                 Else
-                    If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.SUR, PO_BdStruct.JUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
+                    If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.JUR, PO_BdStruct.SUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
                         AddToImpErrLst(m_ImpErrLst, PO_ImpData("RowIdxInTxtFile"), PO_ErrMsg)
                         bErrSet = True
                     End If
@@ -414,7 +414,7 @@ Partial Module MDL_C22_004_Uri
 
             PO_BdStruct.GEN_ZEIOFF_MOTO = PO_BdStruct.GEN_ZEIOFF        '変更前原価は変更後原価に合わせる
             PO_BdStruct.INPMAN = gstrInpMan
-            PO_BdStruct.KousinSiji = UpdateInstruction.Add
+            PO_BdStruct.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
 
             '戻り値
             If bErrSet = True Then

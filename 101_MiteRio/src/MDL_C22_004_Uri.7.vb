@@ -41,7 +41,7 @@ Partial Module MDL_C22_004_Uri
             ' A negative HinLstIdx means the product was not found in g_HinLst. In that case
             ' SOUKO_CD and TANI_JUR keep their initialised values.
             If CInt(PO_ImpData("HinLstIdx")) >= 0 Then  '商品マスタに存在し
-                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
+                If g_HinLst(CInt(PO_ImpData("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                     '在庫要否＝要の場合は倉庫コードをセット
                     PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim    '倉庫コード
                 Else
@@ -84,7 +84,7 @@ Partial Module MDL_C22_004_Uri
                 Dim wTANKA_KETA As Integer = 0
                 '単価桁数をセット HACCP対応の為追加 20140529
                 If CInt(PO_ImpData("TukaLstIdx")) >= 0 Then
-                    Dim w_Tuka As gtypTukaLst = g_TukaLst(CInt(PO_ImpData("TukaLstIdx")))
+                    Dim w_Tuka As CurrencyEntry = g_TukaLst(CInt(PO_ImpData("TukaLstIdx")))
                     wTANKA_KETA = g_TukaLst(CInt(PO_ImpData("TukaLstIdx"))).TukaMst.TANKA_KETA
                 End If
 
@@ -212,7 +212,7 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示データ設定
-            PO_BdStruct.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
+            PO_BdStruct.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
 
 
             ' A tax error still returns a complete line, so the caller decides whether to keep it.
@@ -294,7 +294,7 @@ Partial Module MDL_C22_004_Uri
                 Dim wTANKA_KETA As Integer = 0
                 '単価桁数をセット HACCP対応の為追加 20140529
                 If CInt(PO_ImpData("TukaLstIdx")) >= 0 Then
-                    Dim w_Tuka As gtypTukaLst = g_TukaLst(CInt(PO_ImpData("TukaLstIdx")))
+                    Dim w_Tuka As CurrencyEntry = g_TukaLst(CInt(PO_ImpData("TukaLstIdx")))
                     ' Zero decimal places are used when the currency index is negative.
                     wTANKA_KETA = g_TukaLst(CInt(PO_ImpData("TukaLstIdx"))).TukaMst.TANKA_KETA
                 End If
@@ -409,7 +409,7 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示データ設定
-            PO_BdStruct.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
+            PO_BdStruct.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
 
 
             If IsTmErr = True Then
@@ -502,7 +502,7 @@ Partial Module MDL_C22_004_Uri
             PO_BdStruct.INPMAN = FK01.gstrInpMan
 
             '更新指示データ設定
-            PO_BdStruct.KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
+            PO_BdStruct.KousinSiji = CLS_D11_Uri.enmKouSiji.Add
 
 
             ' A text line has no tax step, so it never returns -50.

@@ -169,7 +169,7 @@ NEXT_FOR:
                             .ZEIRIT = TotalByZeiritArray(ii).ZEIRIT
                             .IKKATUZEI = TotalByZeiritArray(ii).IKKATUZEI
                             .INPMAN = FK01.gstrInpMan
-                            .KousinSiji = CLS_D11_Uri.UpdateInstruction.Add
+                            .KousinSiji = CLS_D11_Uri.enmKouSiji.Add
                         End With
                         PO_HdStruct.Bd.Add(BodyStruct)
                         PI_MaxBodySeq += 1
@@ -557,7 +557,7 @@ EndTry:
             For i As Integer = 0 To UriDelLst.Count - 1
 
                 '請求先を取得
-                iRet = FK02_Search_Seqsk(UriDelLst(i).SEQSK_CD, False, FK02.UsageFilter.SiyoAll, "", 0, 0)
+                iRet = FK02_Search_Seqsk(UriDelLst(i).SEQSK_CD, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
                 ' When the customer lookup fails, the confirm check is skipped and the slip is
                 ' still deleted. gusrFK02_Seqsk holds the result of this lookup.
                 If iRet = 0 Then

@@ -31,7 +31,7 @@ Partial Module MDL_C22_004_Uri
                 fn_Koumoku = New KoumokuLabel
 
                 fn_Koumoku.Initialize()
-                fn_Koumoku.isKoumokuType = enmKoumokuType.UserSeiqHeader
+                fn_Koumoku.isKoumokuType = enmKoumokuType.etc
                 ' Items in this block have no grid position and are hidden, but start selected.
                 fn_Koumoku.labelPoint = Nothing
                 fn_Koumoku.labelVisible = False
@@ -106,7 +106,7 @@ Partial Module MDL_C22_004_Uri
 
                 fn_Koumoku.Initialize()
                 ' No position is set here; labelPoint is used only for items with a check mark.
-                fn_Koumoku.isKoumokuType = enmKoumokuType.Detail
+                fn_Koumoku.isKoumokuType = enmKoumokuType.den
                 'fn_Koumoku.labelPoint はチェックマークがある場合に使用する。
                 'それ以外はNothing
 
@@ -173,7 +173,7 @@ Partial Module MDL_C22_004_Uri
                 fn_Koumoku = New KoumokuLabel
 
                 fn_Koumoku.Initialize()
-                fn_Koumoku.isKoumokuType = enmKoumokuType.Header
+                fn_Koumoku.isKoumokuType = enmKoumokuType.hd
                 ' Grid position comes from the loop index, not from the number of items added, so
                 ' each skipped index still takes a cell. Seven cells per group: index 14 (ADR3)
                 ' gives Point(Floor(14 / 7), 14 Mod 7) = Point(2, 0).
@@ -402,7 +402,7 @@ Partial Module MDL_C22_004_Uri
                 fn_Koumoku = New KoumokuLabel
 
                 fn_Koumoku.Initialize()
-                fn_Koumoku.isKoumokuType = enmKoumokuType.HeaderCheck
+                fn_Koumoku.isKoumokuType = enmKoumokuType.mei
                 ' Same rule with six cells per group: index 22 (CHECK_MK) gives Point(Floor(22 /
                 ' 6), 22 Mod 6) = Point(3, 4). Removing or inserting a case shifts every later
                 ' item's position.
@@ -607,7 +607,7 @@ Partial Module MDL_C22_004_Uri
             g_sHinSyuCd_Zei = ""
             ' A negative result aborts with -255. A positive result continues with g_sHinSyuCd_Zei
             ' left empty.
-            lngRet = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            lngRet = FK02.FK02_Search_Hin(FK01.gunyZEI_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If lngRet = 0 Then
                 g_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_URI
             ElseIf lngRet < 0 Then

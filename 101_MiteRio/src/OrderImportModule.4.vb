@@ -296,7 +296,7 @@ Partial Module OrderImportModule
             If CInt(PO_newRow("TokskLstIdx")) >= 0 Then
                 ' A domestic customer always gets JPY, overriding any currency in the file. A
                 ' foreign customer takes the master currency only when TUKA_CD was not selected.
-                If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = FKDef.genmGaikokumonoFlag.No Then
+                If g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = FKDef.genmGaikokuFl.Uti Then
                     PO_newRow("TUKA_CD") = "JPY"
                 Else
                     If IsKoumokuSelected("TUKA_CD") = False Then
@@ -349,7 +349,7 @@ Partial Module OrderImportModule
             '*************************
 
             '国内の場合
-            If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = FKDef.genmGaikokumonoFlag.No Then
+            If CInt(PO_newRow("TokskLstIdx")) >= 0 AndAlso g_TokskLst(PO_newRow("TokskLstIdx")).TokskMst.GAIKOKU_FL = FKDef.genmGaikokuFl.Uti Then
 
                 '住所3が設定されている場合はクリア
                 PO_newRow("ADR3") = ""

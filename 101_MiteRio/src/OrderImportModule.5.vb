@@ -207,7 +207,7 @@ Partial Module OrderImportModule
                    PO_newRow.Item("DENKU_CD").ToString = "420" OrElse
                    PO_newRow.Item("DENKU_CD").ToString = "430" Then
                 '在庫要の商品は倉庫の指定が必須かチェック
-                If CInt(PO_newRow.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
+                If CInt(PO_newRow.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(CInt(PO_newRow.Item("HinLstIdx"))).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
                     If PO_newRow.Item("SOUKO_CD").ToString = "" Then
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "在庫管理要の商品は倉庫の指定が必須です。")
                         PO_blnErrFlg = True

@@ -178,7 +178,7 @@ Partial Module OrderImportModule
             PO_BdStruct.SYUKKA_FL = genmSyukkaFl.Mi                 '出荷フラグ
 
             '在庫管理する品番の場合
-            If CInt(PO_ImpData.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_ImpData.Item("HinLstIdx")).HinMst.ZAIKO_YOUHI = InventoryRequirement.Need Then
+            If CInt(PO_ImpData.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_ImpData.Item("HinLstIdx")).HinMst.ZAIKO_YOUHI = genmZaikoYouhi.Need Then
                 ' The warehouse is read only for items found in the master that need inventory
                 ' control. Otherwise SOUKO_CD keeps its initialized value.
                 PO_BdStruct.SOUKO_CD = PO_ImpData.Item("SOUKO_CD").ToString.Trim     '倉庫CD
@@ -362,10 +362,10 @@ Partial Module OrderImportModule
                         ZaikoSur = g_HinLst(PO_ImpData.Item("HinLstIdx")).HinMst.ZAIKO_JUR_TNK_NUKI
                 End Select
                 GenkaHou = g_HinLst(PO_ImpData.Item("HinLstIdx")).HinMst.GENKA_HOU
-                ' LastSir, MonthAvg and SoukoMonthAvg always use the stock price. Other methods
+                ' LastSir, MonthAvg and SoukoMovingAvg always use the stock price. Other methods
                 ' use the file GENTANKA if that column is selected, else the master standard cost.
                 Select Case GenkaHou
-                    Case genmGenkaHou.LastSir, genmGenkaHou.MonthAvg, genmGenkaHou.SoukoMonthAvg
+                    Case genmGenkaHou.LastSir, genmGenkaHou.MonthAvg, genmGenkaHou.SoukoMovingAvg
                         PO_BdStruct.GENTANKA = ZaikoSur             '原単価セット
 
                     Case Else
@@ -385,9 +385,8 @@ Partial Module OrderImportModule
             OrElse CInt(PO_ImpData.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_ImpData.Item("HinLstIdx")).HinMst.GENKA_HOU = genmGenkaHou.MonthAvg _
             OrElse CInt(PO_ImpData.Item("HinLstIdx")) >= 0 AndAlso g_HinLst(PO_ImpData.Item("HinLstIdx")).HinMst.GENKA_HOU = genmGenkaHou.LastSir Then
                 ' For these four methods the cost is always recomputed from the GENTANKA set
-                ' above, and a GEN_ZEIOFF column in the file is ignored. SoukoMonthAvg is not in
-                ' this list and goes to the Else branch.
-                If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.SUR, PO_BdStruct.JUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
+                ' above, and a GEN_ZEIOFF column in the file is ignored.
+                If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.JUR, PO_BdStruct.SUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
                     AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
                     Fl_Error = True
                 End If
@@ -397,7 +396,7 @@ Partial Module OrderImportModule
                 If IsKoumokuSelected("GEN_ZEIOFF") = True Then
                     PO_BdStruct.GEN_ZEIOFF = PO_ImpData.Item("GEN_ZEIOFF")      '本体にセット
                 Else
-                    If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.SUR, PO_BdStruct.JUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
+                    If AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.JUR, PO_BdStruct.SUR, PO_BdStruct.GENTANKA, PO_HdStruct.KNG_HSU_FL, PO_BdStruct.GEN_ZEIOFF, PO_ErrMsg) <> 0 Then
                         AddToImpErrLst(m_ImpErrLst, CInt(PO_ImpData.Item("RowIdxInTxtFile")), PO_ErrMsg)
                         Fl_Error = True
                     End If

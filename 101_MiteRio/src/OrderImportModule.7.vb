@@ -60,7 +60,7 @@ Partial Module OrderImportModule
 			If CInt(PO_ImpData("HinLstIdx")) >= 0 Then
 				' A warehouse code is set only when the product was found and it is stock-managed.
 				' Otherwise it keeps the value from Initialize.
-				If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.InventoryRequirement.Need Then
+				If g_HinLst(PO_ImpData("HinLstIdx")).HinMst.ZAIKO_YOUHI = FKDef.genmZaikoYouhi.Need Then
 					PO_BdStruct.SOUKO_CD = PO_ImpData("SOUKO_CD").ToString.Trim
 				End If
 			End If

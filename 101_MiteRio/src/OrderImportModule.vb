@@ -503,7 +503,7 @@ Partial Module OrderImportModule
             g_sHinSyuCd_Zei = "" '消費税用品種コード
             ' 0 sets the tax item-type code. A positive result goes on with an empty code, and a
             ' negative result aborts.
-            iRet = FK02_Search_Hin(gunyZEI_CD, False, FK02.UsageFilter.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            iRet = FK02_Search_Hin(gunyZEI_CD, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If iRet = 0 Then
                 '消費税品種コード
                 g_sHinSyuCd_Zei = FK02.gusrFK02_Hin.HIN_SYU_CD_JYU

@@ -36,7 +36,7 @@ Partial Public Class ProductMasterForm
         If FK01.gunyKNSK_INIT_JIGYOU = FKDef.genmKnskInitJigyou.LoginJigyou Then
             FK04.FK04_GetComboSelectIndex(cboJigyou, "", True, 0, 0)
         End If
-        cboZaikoYouhi.SelectedIndex = MstDef.GetValListIdx(MDL_M52_Main.m_listZaikoYouhi, FKDef.genmZaikoYouhi.Youhi)
+        cboZaikoYouhi.SelectedIndex = MstDef.GetValListIdx(MDL_M52_Main.m_listZaikoYouhi, FKDef.genmZaikoYouhi.Need)
         lblSoukoRm.Text = ""
 
         radLotFl_Normal.Checked = True
@@ -123,7 +123,7 @@ Partial Public Class ProductMasterForm
         FK04.FK04_GetComboSelectIndex(cboGenkaHou, FK01.gunyGENKA_HOU, True, 0, 0)    '原価計算方法
 
 
-        cboKakerituYouhi.SelectedIndex = MstDef.GetValListIdx(MDL_M52_Main.m_listKakerituYouhi, FKDef.genmKakerituYouhi.Youhi)
+        cboKakerituYouhi.SelectedIndex = MstDef.GetValListIdx(MDL_M52_Main.m_listKakerituYouhi, FKDef.genmKakerituYouhi.Need)
 
         lblTokskRm.Text = ""
         lblSirskRm.Text = ""
@@ -132,7 +132,7 @@ Partial Public Class ProductMasterForm
         lblCnter.Text = "0回"
 
         'CASE単価の使用しない時に非表示にする
-        If FK01.gunyUSE_IRISU_CASE = FKDef.genmUseIrisuCase.NotUse Then
+        If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Nasi Then
             lblCaseTanka.Visible = False
             lblCaseNuki.Visible = False
             lblCaseKomi.Visible = False

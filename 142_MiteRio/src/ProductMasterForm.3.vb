@@ -368,7 +368,7 @@ Partial Public Class ProductMasterForm
                 End With
                 ' Column 22 is hidden when case quantity is not used, the same rule that hides the
                 ' case unit prices at 72 and 73.
-                If FK01.gunyUSE_IRISU_CASE = FKDef.genmUseCase.None Then
+                If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Nasi Then
                     .Columns(22).Visible = False
                 End If
 
@@ -445,7 +445,7 @@ Partial Public Class ProductMasterForm
                     .Label = "標準売上ｹｰｽ単価" & vbCrLf & "(税込)"
                     .Width = 120
                 End With
-                If FK01.gunyUSE_IRISU_CASE = FKDef.genmUseCase.None Then
+                If FK01.gunyUSE_IRISU_CASE = FKDef.genmKyokaKbn.Nasi Then
                     .Columns(72).Visible = False    ' 入数使用しない場合はケース単価全て不要に
                     .Columns(73).Visible = False    ' 入数使用しない場合はケース単価全て不要に
                 End If

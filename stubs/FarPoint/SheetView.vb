@@ -257,8 +257,8 @@ Namespace FarPoint.Win.Spread
             Get
                 If index < 0 Then Return Nothing
                 Dim st = StoreOf(kind)
-                Dim v = If(kind = AreaKind.ColumnHeader, st.Peek(Math.Max(0, st.Rows.Count - 1), index), st.Peek(index, Math.Max(0, st.Cols.Count - 1)))?.Value
-                Return If(v Is Nothing, Nothing, Convert.ToString(v))
+                ' A label never set reads as the header's own text (its letter or number), as the grid shows it.
+                Return If(kind = AreaKind.ColumnHeader, HeaderText(kind, Math.Max(0, st.Rows.Count - 1), index), HeaderText(kind, index, Math.Max(0, st.Cols.Count - 1)))
             End Get
             Set(v As String)
                 If index < 0 Then Return

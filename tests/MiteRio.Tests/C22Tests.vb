@@ -1,0 +1,92 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Text
+Imports Xunit
+
+''' <summary>
+''' 101 伝票インポート（C22）：売上のテキスト（カンマ区切り・シフトJIS、見出し行なし、項目は既定の
+''' 売上日・得意先・商品・倉庫・数量・金額）を取り込み、1伝票（同じ売上日・得意先の2行が明細2行）として
+''' 売上ヘッダ（D11_URI_HD）と明細（D12_URI_BD）に書き、取り込んだファイルを _bak.txt に改名すること。
+''' 画面は Main と同じく New FRM_C22_001 で作って表示し、売上・カンマを選んでインポートボタンの処理を呼ぶ
+''' （表示が要る：xvfb-run）。SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。
+''' 得意先・商品はコード ZT22 で始まる行を作り、その得意先の売上伝票とともに後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class C22Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_TOK As String = "ZT22C"
+    Private Const C_HIN As String = "ZT22H"
+
+    Public Sub New()
+        MyBase.New("C22", C_KAI)
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        Const C_DATA As String = "(SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT22%')"
+        For Each tbl As String In New String() {"D12_URI_BD", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "D11_URI_HD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_DATA, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each tbl As String In New String() {"R11_URINYUKN", "R12_SEIQ"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT22%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT22%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT22%'", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    ''' <summary>請求先を兼ねる得意先（円・掛）と商品（課税売上 A2＝10%、在庫不要）を1件ずつ</summary>
+    Private Shared Sub AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIME_YMD1, SIYO_KBN, GENKAKE_FL, SEK_PRN_FL," &
+            " SEIQ_SIM_YMD, TUKA_CD, TOKSK_SYUBETU, JIDO_KOZA_SYU, SIME_TIME, KAKUTEI_TIME, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @nm, @nm, 99, 1, 1, 1, '20261099', 'JPY', 0, 0, '1900/01/01 00:00:00', '1900/01/01 00:00:00', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK), New SqlParameter("@nm", "取込テスト得意先"))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, TANI_NM, JUR_TANI_NM, TANKA_FL, G_TANKA_FL, ZAI_TANKA_FL, KAZEI_URICD," &
+            " KAZEI_SIRCD, SOUKO_CD, SIYO_KBN, HGEN_TNK_NUKI, HIRI_SUR, TUKA_CD, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @nm, @nm, '個', 'kg', 'P', 'P', 'P', 'A2', 'Q2', '0001', 1, 600, 1, 'JPY', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "取込テスト商品"))))
+    End Sub
+
+    <Fact>
+    Public Sub Import_UriFile_WritesOneSlipWithTwoLines()
+        AddMasters()
+        Dim ymd As String = Today.ToString("yyyyMMdd")
+        Dim file As String = Path.Combine(m_dir, "uri.csv")
+        System.IO.File.WriteAllText(file, ymd & "," & C_TOK & "," & C_HIN & ",0001,5,5000" & vbCrLf &
+                                          ymd & "," & C_TOK & "," & C_HIN & ",0001,2,2000" & vbCrLf, Encoding.GetEncoding(932))
+        Dim msgs As List(Of String)
+        Using f As New FRM_C22_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_ColorRadio)(f, "radImp_Uri").Checked = True
+            Ctl(Of Ctl_ColorCheck)(f, "chkKoumokuId").Checked = False
+            Ctl(Of Ctl_ColorRadio)(f, "radKugiri_Comma").Checked = True
+            Ctl(Of Ctl_ColorRadio)(f, "radMoji_ShiftJIS").Checked = True
+            Ctl(Of Ctl_GcColorText)(f, "txtFilePath").Text = file
+            msgs = WithMessages(f, Sub() Invoke(f, "btnImport_Click", f, EventArgs.Empty), Sub(t) Application.DoEvents())
+        End Using
+
+        Assert.Contains("1件中1件を取込みました。", msgs)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.IMPORT_FL, B.LINE_NO, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.ZEI" &
+                                     " FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd ORDER BY B.LINE_NO", ds, "D11",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Dim rows As DataRowCollection = ds.Tables("D11").Rows
+        Assert.Equal(2, rows.Count)
+        Assert.Equal(1, CInt(rows(0)("IMPORT_FL")))
+        Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
+        Assert.Equal(New Decimal() {5D, 2D}, New Decimal() {CDec(rows(0)("SUR")), CDec(rows(1)("SUR"))})
+        Assert.Equal(New Decimal() {1000D, 1000D}, New Decimal() {CDec(rows(0)("TANKA")), CDec(rows(1)("TANKA"))})
+        Assert.Equal(New Decimal() {500D, 200D}, New Decimal() {CDec(rows(0)("ZEI")), CDec(rows(1)("ZEI"))})
+        Assert.True(System.IO.File.Exists(Path.Combine(m_dir, "uri_bak.txt")))
+    End Sub
+
+End Class
