@@ -14,6 +14,33 @@ namespace MiteRio
             QuickDsp = 3
         }
 
+        /// <summary>スプレッド項目（SetSpdInfo の登録順。SPDIDX は非表示のインデックス列）</summary>
+        public enum fldId
+        {
+            high_col = 0,       // 伝区
+            low_col,            // 商品コード
+            lblLotNo_Title,     // 品名
+            lblCarCd_Title,     // 型番・規格
+            lblCarNm,           // 倉庫コード
+            lblKikakuRm,        // 倉庫略名
+            lblOrderNo_Title,   // LOTNo
+            lblOrderNo,         // LOT連番
+            lblRiYmd_Title,     // 賞味期限
+            lblDenKu_Title,     // 原単価区分
+            lblGenkaKin_Title,  // 入数
+            lblGenkaKin,        // ケース
+            lblJuryo_Title,     // 重量
+            lblPcs_Title,       // 重量単位
+            lblSurPcs_Title,    // 数量
+            lblPcs,             // 単位
+            lblTanka,           // 単価
+            lblKin,             // 金額
+            lblBikou1_Title,    // 備考１
+            lblBikou1,          // 備考２
+            lblKakuteiCd,       // マーク
+            SPDIDX              // スプレッド・インデックス
+        }
+
         /// <summary>別スレッドの処理が終わったことを知らせる</summary>
         public delegate void AfterBgwKickEventHandler(ref object sender);
 

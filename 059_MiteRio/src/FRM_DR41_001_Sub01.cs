@@ -336,11 +336,11 @@ namespace MiteRio
 
                 ShortcutsNm.Clear();
                 {
-                    // SetShortcuts takes its arguments by ref, so they are copied into locals and
-                    // GcShortcut1 is written back in case it was replaced.
+                    // The form and GcShortcut1 are passed through locals (SetShortcuts takes them by
+                    // value).
                     Form withBlock = this;
                     var withBlock1 = GcShortcut1;
-                    CtlDef.SetShortcuts(ref withBlock, ref withBlock1, ShortcutsNm.ToArray(), false);
+                    CtlDef.SetShortcuts(withBlock, withBlock1, ShortcutsNm.ToArray(), false);
                     GcShortcut1 = withBlock1;
                 }
                 functionReturnValue = 0;
@@ -380,7 +380,7 @@ namespace MiteRio
                 }
 
                 // 数量作成機能がＯＦＦの場合
-                if (FK01.gunyUSE_IRISU_CASE != FKDef.genmKyokaKbn.Ari)
+                if (FK01.gunyUSE_IRISU_CASE != (int)FKDef.genmKyokaKbn.Ari)
                 {
                     // 数量を無効　非表示
                     {
@@ -534,9 +534,8 @@ namespace MiteRio
                 // -------------------------------------------------------------------
                 {
                     var withBlock = spd1;
-                    // The helper takes the control by ref, so it is copied to a local and assigned
-                    // back afterwards.
-                    SpdComm.SetFocusIndicator(ref withBlock);
+                    // The control is passed through a local (the helper takes it by value).
+                    SpdComm.SetFocusIndicator(withBlock);
                     spd1 = withBlock;
                 }
 
@@ -545,7 +544,7 @@ namespace MiteRio
                 // -------------------------------------------------------------------
                 {
                     var withBlock = spd1;
-                    SpdComm.ChangeInputmap(ref withBlock);
+                    SpdComm.ChangeInputmap(withBlock);
                     spd1 = withBlock;
                 }
 

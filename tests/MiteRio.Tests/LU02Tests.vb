@@ -1,0 +1,65 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 028 入金明細表（LU02）：請求先を入れて集計（F1）すると、その請求先の入金明細と入金額の計が出る。
+''' 画面は Main と同じく New FRM_LU02_001 で作って表示する（表示が要る：xvfb-run）。
+''' 伝区・得意先・入金伝票はテスト用の会社 ZT28 に書き、後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class LU02Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "ZT28"
+
+    Public Sub New()
+        MyBase.New("LU02", C_KAI, "ZT28", "ZTPC28", "入金明細表", PI_LoadLogin:=False)
+        FK01.gstrMyTmpDirNm = m_dir
+
+        Ins("C06_DENKU", "DENKU_CD,DEN_BNR_CD,DENKU_NM,DENKU_RM,SIYO_KBN,ZEIDEN_FL", "610", "6", "入金", "入金", 1, 0)
+        Ins("M32_TOKSK", "TOKSK_CD,TOKSK_NM1,TOKSK_RM,OYA_FL,SEQSK_CD", "Z28A", "請求先A", "請求A", 1, "Z28A")
+        Ins("M32_TOKSK", "TOKSK_CD,TOKSK_NM1,TOKSK_RM,OYA_FL,SEQSK_CD", "Z28B", "請求先B", "請求B", 1, "Z28B")
+        Dim ymd As String = Date.Today.ToString("yyyyMMdd")
+        Ins("D71_NYUKN_HD", "DATA_NO,SEQSK_CD,TOKSK_CD,DEN_YMD,DEN_NO,CNTER", 990281, "Z28A", "Z28A", ymd, 990281, 0)
+        Ins("D71_NYUKN_HD", "DATA_NO,SEQSK_CD,TOKSK_CD,DEN_YMD,DEN_NO,CNTER", 990282, "Z28B", "Z28B", ymd, 990282, 0)
+        Ins("D72_NYUKN_BD", "DATA_NO,MEI_SEQ,LINE_NO,DENKU_CD,KIN,CNTER", 990281, 1, 1, "610", 1000D, 0)
+        Ins("D72_NYUKN_BD", "DATA_NO,MEI_SEQ,LINE_NO,DENKU_CD,KIN,CNTER", 990281, 2, 2, "610", 2000D, 0)
+        Ins("D72_NYUKN_BD", "DATA_NO,MEI_SEQ,LINE_NO,DENKU_CD,KIN,CNTER", 990282, 1, 1, "610", 500D, 0)
+    End Sub
+
+    Private Shared Sub Ins(ByVal PI_Tbl As String, ByVal PI_Cols As String, ByVal ParamArray PI_Vals() As Object)
+        Dim prms As New List(Of SqlParameter) From {New SqlParameter("@p0", C_KAI)}
+        For i As Integer = 0 To PI_Vals.Length - 1
+            prms.Add(New SqlParameter("@p" & (i + 1), PI_Vals(i)))
+        Next
+        Dim sql As String = "INSERT INTO " & PI_Tbl & " (KAISYA_CD," & PI_Cols & ") VALUES (" &
+                            String.Join(",", prms.Select(Function(p) p.ParameterName)) & ")"
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, prms.ToArray))
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "D71_NYUKN_HD", "D72_NYUKN_BD", "C16_OPERATION_LOG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Search_WithSeqsk_ListsItsReceiptsAndTotal()
+        Using f As New FRM_LU02_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcCdBox)(f, "txtSeqskCd").Text = "Z28A"
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+
+            ' 請求先別入金明細表：列 4 が伝票No、列 12 が入金額、最後の行が総合計
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim denNos = Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 4).Text.Trim()).ToList()
+            Assert.Equal(2, denNos.Where(Function(t) t = "990281").Count())
+            Assert.DoesNotContain("990282", denNos)
+            Assert.Equal(3000D, CDec(sh.Cells(sh.RowCount - 1, 12).Value))
+        End Using
+    End Sub
+End Class
