@@ -24,8 +24,10 @@ if [ ! -f "$EXE" ]; then
     exit 1
 fi
 
-# the program was written for Japanese Windows: dates and numbers in the Japanese culture
-export MONO_IOMAP=all LANG=ja_JP.UTF-8
+# the program was written for Japanese Windows: dates and numbers in the Japanese culture, and its
+# code page (Shift_JIS) as the system encoding its text files are written in
+locale -a 2>/dev/null | grep -qix 'ja_JP.sjis' || localedef -f SHIFT_JIS -i ja_JP ja_JP.SJIS 2>/dev/null || true
+export MONO_IOMAP=all LANG=ja_JP.SJIS
 if [ -n "$DISPLAY" ]; then
     exec mono "$EXE" 0001 9999 T001 TERM1
 else
