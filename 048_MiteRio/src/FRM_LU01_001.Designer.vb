@@ -1,0 +1,193 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class FRM_LU01_001
+    Inherits FRM_COM01_001
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Windows フォーム デザイナーで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents pnlJoken As System.Windows.Forms.Panel
+    Friend WithEvents lblJokenTitle As System.Windows.Forms.Label
+    Friend WithEvents cboJoken As Ctl_GcColorCombo
+    Friend WithEvents lblDenYmdTitle As System.Windows.Forms.Label
+    Friend WithEvents txtDenYmdFr As Ctl_GcColorDate
+    Friend WithEvents lblDenYmdKara As System.Windows.Forms.Label
+    Friend WithEvents txtDenYmdTo As Ctl_GcColorDate
+    Friend WithEvents lblTokskTitle As System.Windows.Forms.Label
+    Friend WithEvents txtTokskCd As Ctl_GcCdBox
+    Friend WithEvents lblTokskRm As System.Windows.Forms.Label
+    Friend WithEvents btnSearch As System.Windows.Forms.Button
+    Friend WithEvents btnSyosai As System.Windows.Forms.Button
+    Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.pnlJoken = New System.Windows.Forms.Panel()
+        Me.lblJokenTitle = New System.Windows.Forms.Label()
+        Me.cboJoken = New Ctl_GcColorCombo(Me.components)
+        Me.lblDenYmdTitle = New System.Windows.Forms.Label()
+        Me.txtDenYmdFr = New Ctl_GcColorDate(Me.components)
+        Me.lblDenYmdKara = New System.Windows.Forms.Label()
+        Me.txtDenYmdTo = New Ctl_GcColorDate(Me.components)
+        Me.lblTokskTitle = New System.Windows.Forms.Label()
+        Me.txtTokskCd = New Ctl_GcCdBox(Me.components)
+        Me.lblTokskRm = New System.Windows.Forms.Label()
+        Me.btnSearch = New System.Windows.Forms.Button()
+        Me.btnSyosai = New System.Windows.Forms.Button()
+        Me.spdMain = New FarPoint.Win.Spread.FpSpread()
+        Me.spdMain_Sheet1 = New FarPoint.Win.Spread.SheetView()
+        Me.pnlJoken.SuspendLayout()
+        Me.pnl1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'pnlJoken
+        '
+        Me.pnlJoken.Controls.Add(Me.lblJokenTitle)
+        Me.pnlJoken.Controls.Add(Me.cboJoken)
+        Me.pnlJoken.Controls.Add(Me.lblDenYmdTitle)
+        Me.pnlJoken.Controls.Add(Me.txtDenYmdFr)
+        Me.pnlJoken.Controls.Add(Me.lblDenYmdKara)
+        Me.pnlJoken.Controls.Add(Me.txtDenYmdTo)
+        Me.pnlJoken.Controls.Add(Me.lblTokskTitle)
+        Me.pnlJoken.Controls.Add(Me.txtTokskCd)
+        Me.pnlJoken.Controls.Add(Me.lblTokskRm)
+        Me.pnlJoken.Controls.Add(Me.btnSearch)
+        Me.pnlJoken.Controls.Add(Me.btnSyosai)
+        Me.pnlJoken.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pnlJoken.Name = "pnlJoken"
+        Me.pnlJoken.Size = New System.Drawing.Size(900, 64)
+        Me.pnlJoken.TabIndex = 0
+        '
+        'lblJokenTitle
+        '
+        Me.lblJokenTitle.AutoSize = True
+        Me.lblJokenTitle.Location = New System.Drawing.Point(8, 10)
+        Me.lblJokenTitle.Name = "lblJokenTitle"
+        Me.lblJokenTitle.Text = "条件名"
+        '
+        'cboJoken
+        '
+        Me.cboJoken.Location = New System.Drawing.Point(80, 7)
+        Me.cboJoken.Name = "cboJoken"
+        Me.cboJoken.Size = New System.Drawing.Size(260, 19)
+        Me.cboJoken.TabIndex = 0
+        '
+        'lblDenYmdTitle
+        '
+        Me.lblDenYmdTitle.AutoSize = True
+        Me.lblDenYmdTitle.Location = New System.Drawing.Point(8, 38)
+        Me.lblDenYmdTitle.Name = "lblDenYmdTitle"
+        Me.lblDenYmdTitle.Text = "売上日"
+        '
+        'txtDenYmdFr
+        '
+        Me.txtDenYmdFr.Location = New System.Drawing.Point(80, 35)
+        Me.txtDenYmdFr.Name = "txtDenYmdFr"
+        Me.txtDenYmdFr.Size = New System.Drawing.Size(100, 19)
+        Me.txtDenYmdFr.TabIndex = 1
+        '
+        'lblDenYmdKara
+        '
+        Me.lblDenYmdKara.AutoSize = True
+        Me.lblDenYmdKara.Location = New System.Drawing.Point(184, 38)
+        Me.lblDenYmdKara.Name = "lblDenYmdKara"
+        Me.lblDenYmdKara.Text = "～"
+        '
+        'txtDenYmdTo
+        '
+        Me.txtDenYmdTo.Location = New System.Drawing.Point(204, 35)
+        Me.txtDenYmdTo.Name = "txtDenYmdTo"
+        Me.txtDenYmdTo.Size = New System.Drawing.Size(100, 19)
+        Me.txtDenYmdTo.TabIndex = 2
+        '
+        'lblTokskTitle
+        '
+        Me.lblTokskTitle.AutoSize = True
+        Me.lblTokskTitle.Location = New System.Drawing.Point(330, 38)
+        Me.lblTokskTitle.Name = "lblTokskTitle"
+        Me.lblTokskTitle.Text = "得意先"
+        '
+        'txtTokskCd
+        '
+        Me.txtTokskCd.Location = New System.Drawing.Point(390, 35)
+        Me.txtTokskCd.MaxLength = 14
+        Me.txtTokskCd.Name = "txtTokskCd"
+        Me.txtTokskCd.orgLabelRm = Me.lblTokskRm
+        Me.txtTokskCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtTokskCd.Size = New System.Drawing.Size(110, 19)
+        Me.txtTokskCd.TabIndex = 3
+        '
+        'lblTokskRm
+        '
+        Me.lblTokskRm.AutoSize = True
+        Me.lblTokskRm.Location = New System.Drawing.Point(506, 38)
+        Me.lblTokskRm.Name = "lblTokskRm"
+        '
+        'btnSearch
+        '
+        Me.btnSearch.BackColor = System.Drawing.Color.FromArgb(51, 153, 153)
+        Me.btnSearch.ForeColor = System.Drawing.Color.White
+        Me.btnSearch.Location = New System.Drawing.Point(700, 4)
+        Me.btnSearch.Name = "btnSearch"
+        Me.btnSearch.Size = New System.Drawing.Size(100, 27)
+        Me.btnSearch.UseVisualStyleBackColor = False
+        Me.btnSearch.TabIndex = 4
+        Me.btnSearch.Text = "集計(F1)"
+        '
+        'btnSyosai
+        '
+        Me.btnSyosai.BackColor = System.Drawing.Color.FromArgb(51, 153, 153)
+        Me.btnSyosai.ForeColor = System.Drawing.Color.White
+        Me.btnSyosai.Location = New System.Drawing.Point(700, 34)
+        Me.btnSyosai.Name = "btnSyosai"
+        Me.btnSyosai.Size = New System.Drawing.Size(100, 27)
+        Me.btnSyosai.UseVisualStyleBackColor = False
+        Me.btnSyosai.TabIndex = 5
+        Me.btnSyosai.Text = "詳細設定(&S)"
+        '
+        'spdMain
+        '
+        Me.spdMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.spdMain.Name = "spdMain"
+        Me.spdMain.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.spdMain_Sheet1})
+        Me.spdMain.TabIndex = 1
+        '
+        'spdMain_Sheet1
+        '
+        Me.spdMain_Sheet1.SheetName = "Sheet1"
+        Me.spdMain_Sheet1.RowCount = 0
+        Me.spdMain_Sheet1.ColumnCount = 0
+        '
+        'pnl1
+        '
+        Me.pnl1.Controls.Add(Me.spdMain)
+        Me.pnl1.Controls.Add(Me.pnlJoken)
+        '
+        'FRM_LU01_001
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(920, 640)
+        Me.lblFrmTitle.Text = "売上明細表"
+        Me.Name = "FRM_LU01_001"
+        Me.Text = "売上明細表"
+        Me.pnlJoken.ResumeLayout(False)
+        Me.pnlJoken.PerformLayout()
+        Me.pnl1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
