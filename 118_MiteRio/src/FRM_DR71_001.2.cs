@@ -8,9 +8,6 @@ using System.Text;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
-using COM;
-using Com;
-using Com.CommonControl;
 using GrapeCity.Win.Editors;
 using FarPoint.Win.Spread;
 

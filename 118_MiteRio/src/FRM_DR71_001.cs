@@ -5,7 +5,6 @@ using System.Windows.Forms;
 using FarPoint.Win.Spread;
 using GrapeCity.Win.Editors;
 using FarPoint.Win.Spread.CellType;
-using LornefenFlameCtl;
 using MiteRio;
 
 namespace MiteRio
@@ -36,18 +35,18 @@ namespace MiteRio
             FarPoint.Win.Spread.CellType.NumberCellType NumberCellType1 = new FarPoint.Win.Spread.CellType.NumberCellType();
             FarPoint.Win.Spread.CellType.TextCellType TextCellType11 = new FarPoint.Win.Spread.CellType.TextCellType();
             System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(FRM_DR71_001));
-            this.Ani_ProgressRev1 = new LornefenFlameCtl.Ani_ProgressRev();
+            this.Ani_ProgressRev1 = new MiteRio.Ani_ProgressRev();
             this.grpKey = new System.Windows.Forms.GroupBox();
             this.pnlKey = new System.Windows.Forms.Panel();
             this.pnlNyuDenSyuFl = new System.Windows.Forms.Panel();
-            this.radNyuDenSyuFl_MaeFuri = new LornefenFlameCtl.Ctl_ColorRadio();
-            this.radNyuDenSyuFl_Maeuke = new LornefenFlameCtl.Ctl_ColorRadio();
-            this.radNyuDenSyuFl_Normal = new LornefenFlameCtl.Ctl_ColorRadio();
+            this.radNyuDenSyuFl_MaeFuri = new MiteRio.Ctl_ColorRadio();
+            this.radNyuDenSyuFl_Maeuke = new MiteRio.Ctl_ColorRadio();
+            this.radNyuDenSyuFl_Normal = new MiteRio.Ctl_ColorRadio();
             this.lblNyuDenSyuFl_Title = new System.Windows.Forms.Label();
             this.lblTokskCd = new System.Windows.Forms.Label();
             this.lblTokskNm = new System.Windows.Forms.Label();
             this.lblToksk_Title = new System.Windows.Forms.Label();
-            this.txtDenNo = new LornefenFlameCtl.Ctl_GcColorText(this.components);
+            this.txtDenNo = new MiteRio.Ctl_GcColorText(this.components);
             this.DropDownButton1 = new GrapeCity.Win.Editors.DropDownButton();
             this.lblDenNo_Title = new System.Windows.Forms.Label();
             this.grpHd = new System.Windows.Forms.GroupBox();
