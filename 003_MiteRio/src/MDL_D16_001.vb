@@ -13,7 +13,7 @@ Module MDL_D16_001
     '履歴            :
     '***************************************************************************
 
-    Public m_clsNyk As CLS_D71_Nyk
+    Public m_clsNyk As ReceiptDataAccess
     Public g_bD16_OkClick As Boolean = False
     '****************************************************
     '*  メニュー画面以外の画面を起動するときのモード   *
