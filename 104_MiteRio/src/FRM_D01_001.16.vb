@@ -2,7 +2,7 @@ Option Explicit On
 Option Strict Off
 
 Imports FarPoint.Win.Spread
-Imports Lornefen
+Imports MiteRio
 
 Partial Public Class FRM_D01_001
     Inherits FRM_COM01_001
