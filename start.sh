@@ -13,6 +13,8 @@ fi
 
 # the stand-in printer device (stubs/printer)
 bash stubs/printer/start.sh >/dev/null 2>&1 || true
+# the stand-in mail server (stubs/smtp)
+bash stubs/smtp/start.sh >/dev/null 2>&1 || true
 
 if [ -n "$1" ]; then
     EXE=bin/FkHb_$1.exe

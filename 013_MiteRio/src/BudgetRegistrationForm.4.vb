@@ -715,7 +715,7 @@ Partial Public Class BudgetRegistrationForm
                     .Cell("**年間予算", 0, PrintRCount).Attr.Format = "#,##0"
 
                     For i As Integer = 1 To 12
-                        .Cell("**" & CStr(i + 0) & "月度予算", 0, PrintRCount).Attr.Format = "#,##0"
+                        .Cell("**" & CStr(i + 0) & "月目予算", 0, PrintRCount).Attr.Format = "#,##0"
                     Next i
 
                     'CDを比較してブレイク状態を確認してる

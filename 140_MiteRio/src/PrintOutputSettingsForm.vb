@@ -48,10 +48,10 @@ Public Class PrintOutputSettingsForm
             ' FkHb_ListFmtA_B.xlsx. ReportPrint and btnDesignXls look for it in gstrXlsDirNm.
             m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
 
-            ' The ProgID lookup only detects whether Excel is registered. When it is not, the
+            ' The lookup only detects whether the Excel class is there. When it is not, the
             ' design tab is removed and the Excel button disabled. RemoveAt(1) relies on TabPage2
             ' being the second tab.
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
 
             If (m_ExcelType Is Nothing) Then
                 TabControl1.TabPages.RemoveAt(1)

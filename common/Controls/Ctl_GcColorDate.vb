@@ -175,4 +175,18 @@ Public Class Ctl_GcColorDate_NoFormat
     Public Sub New(ByVal container As IContainer)
         MyBase.New(container)
     End Sub
+
+    ''' <summary>
+    ''' 日付を入力フィールド（Fields）の形で（年・月のフィールドなら yyyyMM、空は ""）。Fields がなければ yyyyMMdd。
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Overrides Property Text As String
+        Get
+            If Not Me.Value.HasValue OrElse Me.Fields.Count = 0 Then Return MyBase.Text
+            Return Me.Value.Value.ToString(String.Concat(Me.Fields), Globalization.CultureInfo.InvariantCulture)
+        End Get
+        Set(value As String)
+            MyBase.Text = value
+        End Set
+    End Property
 End Class

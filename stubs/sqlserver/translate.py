@@ -299,7 +299,7 @@ def _output_names(tree):
     """Output column names as the query wrote them: a list by position when the select
     list has no *, else a dict lower -> as written."""
     sel = tree
-    while isinstance(sel, exp.Union):
+    while isinstance(sel, (exp.Union, exp.Subquery, exp.Paren)):
         sel = sel.this
     if not isinstance(sel, exp.Select):
         return {}
@@ -428,7 +428,7 @@ def _sysvars(toks, info):
 def translate_statement(toks, info):
     first = _upw(toks[0])
     toks = _sysvars(toks, info)
-    if first in ("SELECT", "(") or (first == "WITH"):
+    if first in ("SELECT", "WITH") or toks[0].text == "(":
         return _select(toks, info)
     if first == "INSERT":
         return _insert(toks, info)
