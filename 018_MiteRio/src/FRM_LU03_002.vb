@@ -1,3 +1,5 @@
+Imports MiteRio.JokenDialogCom
+
 ''' <summary>
 ''' 見積明細表 詳細設定（FRM_LU03_002）。デザイナー部分だけが残っていたフォームの処理部分。
 ''' FRM_LU03_001 の 詳細設定 から New(条件名) で開かれ、m_Joken の抜粋条件を表示し、
@@ -280,30 +282,6 @@ Partial Public Class FRM_LU03_002
             .KaiPage = chkKaiPage.Checked
         End With
     End Sub
-
-    Private Sub SetCd(ByVal PI_Box As Ctl_GcCdBox, ByVal PI_Cd As String)
-        PI_Box.Text = PI_Cd
-        PI_Box.CdCheck()
-    End Sub
-
-    Private Sub SetNum(ByVal PI_Box As Ctl_GcColorNum, ByVal PI_Val As String)
-        If Trim(PI_Val) = "" Then
-            PI_Box.Value = Nothing
-        Else
-            PI_Box.Value = CDec(PI_Val)
-        End If
-    End Sub
-
-    ''' <summary>数値の条件は SQL にそのまま入るため、区切りのない数字で返す（空は ""）</summary>
-    Private Function NumText(ByVal PI_Box As Ctl_GcColorNum) As String
-        If Not PI_Box.Value.HasValue Then Return ""
-        Return PI_Box.Value.Value.ToString(Globalization.CultureInfo.InvariantCulture)
-    End Function
-
-    Private Function ComboTag(ByVal PI_Cbo As Ctl_GcColorCombo) As String
-        If PI_Cbo.SelectedItem Is Nothing OrElse PI_Cbo.SelectedItem.Tag Is Nothing Then Return ""
-        Return PI_Cbo.SelectedItem.Tag.ToString
-    End Function
 
     Private Sub FRM_LU03_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode

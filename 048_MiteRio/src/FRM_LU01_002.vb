@@ -1,3 +1,5 @@
+Imports MiteRio.JokenDialogCom
+
 ''' <summary>
 ''' 売上明細表 詳細設定（FRM_LU01_002）。デザイナー部分だけが残っていたフォームの処理部分
 ''' （受注明細表の詳細設定と同じ形）。FRM_LU01_001 の 詳細設定 から New(条件名) で開かれ、m_Joken の条件を表示し、
@@ -272,16 +274,6 @@ Partial Public Class FRM_LU01_002
             .KaiPage = chkKaiPage.Checked
         End With
     End Sub
-
-    Private Sub SetCd(ByVal PI_Box As Ctl_GcCdBox, ByVal PI_Cd As String)
-        PI_Box.Text = PI_Cd
-        PI_Box.CdCheck()
-    End Sub
-
-    Private Function ComboTag(ByVal PI_Cbo As Ctl_GcColorCombo) As String
-        If PI_Cbo.SelectedItem Is Nothing OrElse PI_Cbo.SelectedItem.Tag Is Nothing Then Return ""
-        Return PI_Cbo.SelectedItem.Tag.ToString
-    End Function
 
     Private Sub FRM_LU01_002_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode

@@ -4,9 +4,10 @@ Imports FarPoint.Win.Spread
 ''' 未払残高一覧表（LS33）のメイン画面。どのファイルにも無かったため、呼び出し先のデータモジュール（MDL_LS33_001）と
 ''' 同じ形の買掛残高一覧表（LS30）の画面から、最も簡素な形で書いたもの：帳票種別・対象期間・支払先・事業所・税表示を
 ''' 指定し、集計(F1) で未払ワーク（WLS33_MIHARAI_1/_2）を作って支払先ごとの未払残高を一覧表示、F11 エクセル。
+''' 一覧表の共通の部分（ファンクションキー・F1・エクセル・終了ログ）は DetailListFormBase。
 ''' </summary>
 Partial Public Class FRM_LS33_001
-    Inherits FRM_COM01_001
+    Inherits DetailListFormBase
 
     ''' <summary>一覧の列</summary>
     Private Enum enmCol
@@ -25,30 +26,13 @@ Partial Public Class FRM_LS33_001
         ListEnd
     End Enum
 
-    ''' <summary>取得データ</summary>
-    Private m_ds As DataSet
-
-    ''' <summary>エクセル出力時の条件表示</summary>
-    Private m_prtJoken As New Text.StringBuilder
-
     Public Sub New()
 
         InitializeComponent()
 
         Dim strErrMsg As String = ""
         Try
-            Me.Text = lblFrmTitle.Text
-            pnl1.Dock = DockStyle.Fill
-            pnl1.BringToFront()
-
-            ' この画面では F5～F10 を使わない
-            For Each b As Button In New Button() {btnF5, btnF6, btnF7, btnF8, btnF9}
-                b.Text = ""
-            Next
-            btnF10.Visible = False
-            lblF10.Visible = False
-            btnF11.Text = "エクセル"
-            lblF11.Text = "F11"
+            InitListScreen(C_MSGBOX_TITLE, spdMain)
 
             m_Joken.Initialize()
 
@@ -88,32 +72,8 @@ Partial Public Class FRM_LS33_001
 
     End Sub
 
-    Private Sub FRM_LS33_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        If m_ds IsNot Nothing Then
-            m_ds.Dispose()
-            m_ds = Nothing
-        End If
-        FK01_WriteOpeLog("終了", "")
-    End Sub
-
-    Private Sub FRM_LS33_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If Not Me.Enabled Then Return
-        If e.KeyCode = Keys.F1 Then
-            e.Handled = True
-            btnSearch_Click(Nothing, Nothing)
-        End If
-    End Sub
-
-    ''' <summary>一覧表示中だけ F11 を使える</summary>
-    Private Sub SubChangeMode(ByVal PI_Hyoji As Boolean)
-        SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F11, If(PI_Hyoji, SyoriBtnState.CanUse, SyoriBtnState.OutOfUse))
-        SyoriBtnChg(SyoriBtnIdxCom.F12, SyoriBtnState.CanUse)
+    Protected Overrides Sub SubF1Syori()
+        btnSearch_Click(Nothing, Nothing)
     End Sub
 
     ''' <summary>一覧の列見出しと幅（支払額の見出しは薄青）</summary>
@@ -246,33 +206,17 @@ Partial Public Class FRM_LS33_001
         Next
     End Sub
 
-    ''' <summary>F11 エクセル：一覧をそのまま .xlsx に書き出す</summary>
-    Protected Overrides Sub SubF11Syori()
-        Dim strErrMsg As String = ""
-        Try
-            If spdMain_Sheet1.RowCount = 0 Then
-                strErrMsg = "出力するデータがありません"
-                Exit Try
-            End If
-            FK01_WriteOpeLog("エクセル", "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text &
-                             ", 支払先コード: " & txtSihskCdFr.Text & " ～ " & txtSihskCdTo.Text)
+    Protected Overrides Function ExcelOpeLog() As String
+        Return "期間: " & txtKikanFr.Text & " ～ " & txtKikanTo.Text &
+               ", 支払先コード: " & txtSihskCdFr.Text & " ～ " & txtSihskCdTo.Text
+    End Function
 
-            m_prtJoken.Length = 0
-            m_prtJoken.AppendLine(cboTyohyo.SelectedItem.Text & " ")
-            m_prtJoken.AppendLine("期間: " & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo) & " ")
-            m_prtJoken.AppendLine("支払先: " & txtSihskCdFr.Text & " " & lblSihskRmFr.Text & "～" & txtSihskCdTo.Text & " " & lblSihskRmTo.Text)
-            m_prtJoken.AppendLine(If(m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou, "税表示: 調整税", "税表示: 一括税"))
-
-            SetExceDirectOut(Me, C_MSGBOX_TITLE, spdMain, m_prtJoken, strErrMsg)
-
-        Catch ex As Exception
-            Dim sf As StackFrame = New StackTrace().GetFrame(0)
-            strErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
-        Finally
-            If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
-        End Try
-    End Sub
+    Protected Overrides Function MakeExcelJoken(ByVal PO_Joken As Text.StringBuilder) As String
+        PO_Joken.AppendLine(cboTyohyo.SelectedItem.Text & " ")
+        PO_Joken.AppendLine("期間: " & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo) & " ")
+        PO_Joken.AppendLine("支払先: " & txtSihskCdFr.Text & " " & lblSihskRmFr.Text & "～" & txtSihskCdTo.Text & " " & lblSihskRmTo.Text)
+        PO_Joken.AppendLine(If(m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou, "税表示: 調整税", "税表示: 一括税"))
+        Return C_MSGBOX_TITLE
+    End Function
 
 End Class

@@ -5,9 +5,10 @@ Imports MiteRio.MDL_LU21_001
 ''' 同じ形の支払状況一覧表（LS21）の画面に倣い、最も簡素な形で書いたもの：帳票種別・回収予定月・請求先・
 ''' 入金グループ・事業所、詳細設定（FRM_LU21_002）、集計(F1) で WLU21_KAISYU_ITIRAN_1 を作って一覧表示、F11 エクセル。
 ''' 印刷は帳票デザイン（FkHb_ListFmtLU21_回収状況一覧表.xlsx）が無いため持たない。
+''' 一覧表の共通の部分（ファンクションキー・F1・エクセル・終了ログ）は DetailListFormBase。
 ''' </summary>
 Public Class FRM_LU21_001
-    Inherits FRM_COM01_001
+    Inherits DetailListFormBase
 
     Private Const C_STYLENAME_TEXT As String = "styText"
     Private Const C_STYLENAME_TEXT_RIGHT As String = "styTextRight"
@@ -32,9 +33,6 @@ Public Class FRM_LU21_001
         ListEnd
     End Enum
 
-    Private m_ds As DataSet
-    Private m_prtJoken As New Text.StringBuilder
-
     Private m_titleJissekiMon As String
     Private m_titleTairyuZenzen As String
     Private m_titleTairyuZen As String
@@ -47,17 +45,8 @@ Public Class FRM_LU21_001
         InitializeComponent()
         Dim strMsg As String = ""
         Try
-            Me.Text = lblFrmTitle.Text
-            pnl1.Dock = DockStyle.Fill
-            pnl1.BringToFront()
-
             ' この画面では F5～F10 を使わない（印刷の帳票デザインが無い）
-            For Each b As Button In New Button() {btnF5, btnF6, btnF7, btnF8, btnF9}
-                b.Text = ""
-            Next
-            btnF10.Visible = False
-            lblF10.Visible = False
-            btnF11.Text = "エクセル"
+            InitListScreen(C_XLS_SHEET_NM, spdMain)
 
             ' ReadIni が除外条件と自社商事分出力を前回値で上書きする
             MDL_LU21_Main.m_Joken.Initialize()
@@ -112,28 +101,11 @@ Public Class FRM_LU21_001
     End Sub
 
     Private Sub FRM_LU21_001_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
-        FK01.FK01_WriteOpeLog("終了", "")
         WriteIni()
     End Sub
 
-    Private Sub FRM_LU21_001_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
-        If Me.Enabled = False Then Exit Sub
-        If e.KeyCode = Keys.F1 Then
-            e.Handled = True
-            btnSearch_Click(Nothing, Nothing)
-        End If
-    End Sub
-
-    ''' <summary>一覧表示中だけ F11 を使える</summary>
-    Private Sub SubChangeMode(ByVal PI_Hyoji As Boolean)
-        SyoriBtnChg(SyoriBtnIdxCom.F5, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F6, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F7, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F8, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
-        SyoriBtnChg(SyoriBtnIdxCom.F11, If(PI_Hyoji, SyoriBtnState.CanUse, SyoriBtnState.OutOfUse))
-        SyoriBtnChg(SyoriBtnIdxCom.F12, SyoriBtnState.CanUse)
+    Protected Overrides Sub SubF1Syori()
+        btnSearch_Click(Nothing, Nothing)
     End Sub
 
     Private Function SetSpdDefine() As Integer
@@ -356,36 +328,23 @@ Public Class FRM_LU21_001
         Return intRtn
     End Function
 
-    Protected Overrides Sub SubF11Syori()
-        Dim strMsg As String = ""
-        Try
-            If spdMain.ActiveSheet.RowCount = 0 Then
-                strMsg = "出力するデータがありません"
-                Exit Try
-            End If
-            Me.Enabled = False
-            Me.Cursor = Cursors.WaitCursor
+    ''' <summary>エクセル出力中は画面を使えなくする</summary>
+    Protected Overrides ReadOnly Property ExcelWaitCursor As Boolean
+        Get
+            Return True
+        End Get
+    End Property
 
-            FK01.FK01_WriteOpeLog("エクセル", cboTyohyo.Text & ", 回収予定月: " & MDL_LU21_Main.m_Joken.YoteiTuki & ", 請求先コード: " & txtSeqskCdFr.Text & " ～ " & txtSeqskCdTo.Text)
+    Protected Overrides Function ExcelOpeLog() As String
+        Return cboTyohyo.Text & ", 回収予定月: " & MDL_LU21_Main.m_Joken.YoteiTuki & ", 請求先コード: " & txtSeqskCdFr.Text & " ～ " & txtSeqskCdTo.Text
+    End Function
 
-            m_prtJoken.Length = 0
-            m_prtJoken.AppendLine(cboTyohyo.Text & " ")
-            m_prtJoken.AppendLine("回収予定月: " & Format(CInt(MDL_LU21_Main.m_Joken.YoteiTuki), "####/##") & " ")
-            m_prtJoken.AppendLine("請求先: " & txtSeqskCdFr.Text & " " & lblSeqskRmFr.Text & "～" & txtSeqskCdTo.Text & " " & lblSeqskRmTo.Text)
-
-            Com08.SetExceDirectOut(Me, C_XLS_SHEET_NM, Me.spdMain, m_prtJoken, strMsg)
-
-        Catch ex As Exception
-            Dim objFrame As StackFrame = New StackTrace().GetFrame(0)
-            strMsg = ex.Message + vbCrLf + vbCrLf + objFrame.GetMethod().ReflectedType.ToString + vbCrLf + objFrame.GetMethod().Name
-        Finally
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            If strMsg <> "" Then
-                MessageBox.Show(strMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
-        End Try
-    End Sub
+    Protected Overrides Function MakeExcelJoken(ByVal PO_Joken As Text.StringBuilder) As String
+        PO_Joken.AppendLine(cboTyohyo.Text & " ")
+        PO_Joken.AppendLine("回収予定月: " & Format(CInt(MDL_LU21_Main.m_Joken.YoteiTuki), "####/##") & " ")
+        PO_Joken.AppendLine("請求先: " & txtSeqskCdFr.Text & " " & lblSeqskRmFr.Text & "～" & txtSeqskCdTo.Text & " " & lblSeqskRmTo.Text)
+        Return C_XLS_SHEET_NM
+    End Function
 
     Private Sub txtSeqskCdFr_Validated(sender As Object, e As EventArgs) Handles txtSeqskCdFr.Validated
         If txtSeqskCdTo.Text < txtSeqskCdFr.Text Then
