@@ -15,6 +15,8 @@ fi
 bash stubs/printer/start.sh >/dev/null 2>&1 || true
 # the stand-in mail server (stubs/smtp)
 bash stubs/smtp/start.sh >/dev/null 2>&1 || true
+# the stand-in Azure file share (stubs/azurefiles) that WebReport publishing writes to
+bash stubs/azurefiles/start.sh >/dev/null 2>&1 || true
 
 if [ -n "$1" ]; then
     EXE=bin/FkHb_$1.exe

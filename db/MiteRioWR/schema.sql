@@ -59,7 +59,7 @@ CREATE TABLE App_WR11_CHOBO (
     T_NM2 nvarchar(400) NULL DEFAULT '',
     DL_HMS nvarchar(400) NULL DEFAULT '',
     DL_YMD char(8) NULL DEFAULT '',
-    H_HMS datetime NULL,
+    H_HMS nvarchar(400) NULL DEFAULT '',
     UP_FILE_NM nvarchar(400) NULL DEFAULT '',
     T_YYYY nvarchar(400) NULL DEFAULT '',
     CNTER int NOT NULL DEFAULT 0,
