@@ -14,3 +14,7 @@ GO
 -- 契約者のメール設定
 INSERT INTO App_WR01_UNYO_K (KEIYAKU_ID_K, MAIL, MAIL_ACCOUNT, MAIL_PASS, SMTP_SERVER, MAIL_PORT, MAIL_SECURITY, INIT_PASS, HASH_PASS) VALUES ('001', 'miterio@localhost', 'miterio@localhost', 'smtp-standin', '127.0.0.1', 2525, 0, '', '');
 GO
+-- The mail texts (件名, 本文, 署名) of the contract 001 that 037 (01_UserCreate: a new WebReport user) and 039
+-- (04_ChoboKokai: a document published) read by Title
+INSERT INTO App_WR03_MSG (ID, KEIYAKU_ID, TITLE, SETUMEI, KENMEI, DESCRIPTION, SYOMEI, IMAGE, ISACTIVE, POSTEDBY, SYORI_YMD) VALUES ('1', '001', '01_UserCreate', N'利用者登録', N'WebReport 利用者登録のお知らせ', N'WebReport の利用者に登録しました。', N'サンプル商事株式会社', '', 1, '9999', '20260401');
+INSERT INTO App_WR03_MSG (ID, KEIYAKU_ID, TITLE, SETUMEI, KENMEI, DESCRIPTION, SYOMEI, IMAGE, ISACTIVE, POSTEDBY, SYORI_YMD) VALUES ('2', '001', '04_ChoboKokai', N'帳票公開', N'帳票公開のお知らせ', N'WebReport に帳票を公開しました。', N'サンプル商事株式会社', '', 1, '9999', '20260401');

@@ -34,6 +34,7 @@ CREATE TABLE App_WR03_MSG (
     POSTEDON datetime NULL,
     SETUMEI nvarchar(4000) NULL DEFAULT '',
     SYOMEI nvarchar(400) NULL DEFAULT '',
+    IMAGE nvarchar(4000) NULL DEFAULT '',
     SYORI_YMD char(8) NULL DEFAULT ''
 )
 GO

@@ -2,11 +2,15 @@
 # (no real mail server here). A small SMTP server on 127.0.0.1, standard library only:
 #  - STARTTLS, and implicit TLS on the same port (a connection whose first bytes are a TLS
 #    handshake is served over TLS from the start; the program picks one by MAIL_SECURITY),
-#    with a self-signed certificate made with openssl at start;
+#    with a certificate for 127.0.0.1 (the mail settings' SMTP_SERVER; as subject name and as
+#    subjectAltName address, with no DNS name there: Mono's TLS checks a host given as an address
+#    against the subject name, and only when no DNS name is present) signed by a local CA, both
+#    made with openssl at start in --certdir (the CA is kept while it exists);
+#    start.sh makes the machine and Mono trust that CA;
 #  - AUTH PLAIN and AUTH LOGIN (over TLS only) accepting the one account it is given;
 #  - each message received is kept as an .eml file (the data as sent, with Return-Path and
 #    X-Envelope-To for the envelope) under the mail folder, default /tmp/smtp-standin/.
-# Usage: python3 smtp_server.py --port 2525 --user ACCOUNT --password PASS [--dir DIR]
+# Usage: python3 smtp_server.py --port 2525 --user ACCOUNT --password PASS [--dir DIR] [--certdir DIR]
 # Started and stopped by start.sh / stop.sh.
 import argparse
 import base64
@@ -32,14 +36,28 @@ def log(msg):
 
 
 def make_tls_context(certdir):
-    """A self-signed certificate for localhost / 127.0.0.1, made with openssl."""
+    """A local CA (kept while it exists) and a certificate for 127.0.0.1 signed by it."""
     os.makedirs(certdir, exist_ok=True)
-    key = os.path.join(certdir, 'key.pem')
-    crt = os.path.join(certdir, 'cert.pem')
-    subprocess.run(['openssl', 'req', '-x509', '-newkey', 'rsa:2048', '-nodes', '-days', '30',
-                    '-subj', '/CN=localhost', '-addext', 'subjectAltName=DNS:localhost,IP:127.0.0.1',
-                    '-keyout', key, '-out', crt],
-                   check=True, stdout=subprocess.DEVNULL, stderr=subprocess.DEVNULL)
+    ca_key = os.path.join(certdir, 'ca.key')
+    ca_crt = os.path.join(certdir, 'ca.crt')
+    if not (os.path.exists(ca_key) and os.path.exists(ca_crt)):
+        subprocess.run(['openssl', 'req', '-x509', '-newkey', 'rsa:2048', '-nodes', '-days', '3650',
+                        '-subj', '/CN=MiteRio SMTP stand-in CA', '-keyout', ca_key, '-out', ca_crt,
+                        '-addext', 'basicConstraints=critical,CA:TRUE',
+                        '-addext', 'keyUsage=critical,keyCertSign,cRLSign'],
+                       check=True, capture_output=True)
+    key = os.path.join(certdir, 'server.key')
+    csr = os.path.join(certdir, 'server.csr')
+    crt = os.path.join(certdir, 'server.crt')
+    ext = os.path.join(certdir, 'server.ext')
+    with open(ext, 'w') as f:
+        f.write('basicConstraints=CA:FALSE\nkeyUsage=digitalSignature,keyEncipherment\n'
+                'extendedKeyUsage=serverAuth\nsubjectAltName=IP:127.0.0.1\n')
+    subprocess.run(['openssl', 'req', '-new', '-newkey', 'rsa:2048', '-nodes', '-subj', '/CN=127.0.0.1',
+                    '-keyout', key, '-out', csr], check=True, capture_output=True)
+    subprocess.run(['openssl', 'x509', '-req', '-in', csr, '-CA', ca_crt, '-CAkey', ca_key,
+                    '-CAcreateserial', '-days', '825', '-sha256', '-extfile', ext, '-out', crt],
+                   check=True, capture_output=True)
     ctx = ssl.SSLContext(ssl.PROTOCOL_TLS_SERVER)
     ctx.load_cert_chain(crt, key)
     return ctx
