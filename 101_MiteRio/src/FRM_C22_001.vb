@@ -1077,7 +1077,7 @@ Public Class FRM_C22_001
                 ' throws when the target exists.
                 Dim strFileNm As String = System.IO.Path.GetFileNameWithoutExtension(txtFilePath.Text)
                 Dim fInfo As New System.IO.FileInfo(txtFilePath.Text)
-                Dim strBakPath As String = System.IO.Path.Combine(fInfo.Directory.FullName, strFileNm & "_bak.txt")
+                Dim strBakPath As String = fInfo.Directory.FullName & "\" & strFileNm & "_bak.txt"
                 If System.IO.File.Exists(strBakPath) Then
                     System.IO.File.Delete(strBakPath)
                 End If
