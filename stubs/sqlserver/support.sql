@@ -40,11 +40,16 @@ DO $$ BEGIN
     END IF;
 END $$;
 
+-- a time as SQL Server's datetime keeps it: in 1/300 seconds (.517, not .518), so that what
+-- a client reads back and compares again matches what is stored
+CREATE OR REPLACE FUNCTION public.tsql_dt(d timestamp) RETURNS timestamp(3)
+    LANGUAGE sql IMMUTABLE AS $$ SELECT (date_trunc('second', d)
+        + round(extract(microseconds FROM d)::numeric % 1000000 * 0.0003) / 300 * interval '1 second')::timestamp(3) $$;
 CREATE OR REPLACE FUNCTION public.getdate() RETURNS timestamp(3)
-    LANGUAGE sql VOLATILE AS $$ SELECT clock_timestamp()::timestamp(3) $$;
+    LANGUAGE sql VOLATILE AS $$ SELECT tsql_dt(clock_timestamp()::timestamp) $$;
 -- DATEADD(unit, n, d)
 CREATE OR REPLACE FUNCTION public.dateadd(u text, n numeric, d timestamp) RETURNS timestamp(3)
-    LANGUAGE sql IMMUTABLE AS $$ SELECT (d + n * ('1 ' || u)::interval)::timestamp(3) $$;
+    LANGUAGE sql IMMUTABLE AS $$ SELECT tsql_dt(d + n * ('1 ' || u)::interval) $$;
 -- ISNULL(x, ''): '' read as the type of x
 CREATE OR REPLACE FUNCTION public.tsql_isnull_e(x text) RETURNS text
     LANGUAGE sql IMMUTABLE AS $$ SELECT COALESCE(x, '') $$;
@@ -136,4 +141,4 @@ CREATE OR REPLACE FUNCTION public.ltrim(x numeric) RETURNS text
 
 CREATE TABLE IF NOT EXISTS tsql.version (v text);
 CREATE OR REPLACE FUNCTION public.getutcdate() RETURNS timestamp(3)
-    LANGUAGE sql VOLATILE AS $$ SELECT (clock_timestamp() AT TIME ZONE 'UTC')::timestamp(3) $$;
+    LANGUAGE sql VOLATILE AS $$ SELECT tsql_dt(clock_timestamp() AT TIME ZONE 'UTC') $$;

@@ -9,6 +9,7 @@
 # the shorter side), bare NULLs in a UNION branch (typed as the other branches' column, else
 # PostgreSQL makes them text). Identifiers are folded to lower case and
 # quoted, so PostgreSQL sees them case-insensitively as SQL Server does.
+import datetime
 import re
 
 import sqlglot
@@ -562,10 +563,123 @@ def _type_union_nulls(tree, types):
                     e.replace(cast)
 
 
+_NUMBER_TYPES = ("smallint", "integer", "int", "bigint", "numeric", "decimal", "double", "real", "float", "money")
+_DT_COLON_MS = re.compile(r"^(\d{4}[/-]\d{1,2}[/-]\d{1,2}[ T]\d{1,2}:\d{2}:\d{2}):(\d{1,3})$")
+
+
+def _kind(typ):
+    """'number' or 'datetime' for a type, else None."""
+    if typ is None:
+        return None
+    s = (typ.sql(dialect="postgres") if isinstance(typ, exp.DataType) else str(typ)).lower()
+    if s.startswith(("timestamp", "date")):
+        return "datetime"
+    return "number" if s.startswith(_NUMBER_TYPES) else None
+
+
+def _expr_kind(e, types):
+    """'number' or 'datetime' for an expression, as far as it can be told from literals, casts,
+    the columns of its SELECT's tables (or derived tables) and what is built from them."""
+    e = e.unalias()
+    while isinstance(e, exp.Paren):
+        e = e.this
+    if isinstance(e, exp.Literal):
+        return None if e.is_string else "number"
+    if isinstance(e, exp.Neg):
+        return _expr_kind(e.this, types)
+    if isinstance(e, exp.Cast):
+        return _kind(e.to)
+    if isinstance(e, exp.Count):
+        return "number"
+    if isinstance(e, (exp.Sum, exp.Max, exp.Min, exp.Avg)):
+        return _expr_kind(e.this, types)
+    if isinstance(e, (exp.Add, exp.Sub, exp.Mul, exp.Div)):
+        k = {_expr_kind(e.this, types), _expr_kind(e.expression, types)}
+        return "number" if "number" in k else None
+    if isinstance(e, exp.Case):
+        branches = [i.args.get("true") for i in e.args.get("ifs") or []] + [e.args.get("default")]
+        return next((k for k in (_expr_kind(b, types) for b in branches if b is not None) if k), None)
+    if isinstance(e, exp.Coalesce) or (isinstance(e, exp.Anonymous) and str(e.this).upper() == "ISNULL"):
+        args = [e.this] + list(e.expressions) if isinstance(e, exp.Coalesce) else list(e.expressions)
+        return next((k for k in (_expr_kind(a, types) for a in args) if k), None)
+    if isinstance(e, exp.Column) and types is not None and not isinstance(e.this, exp.Star):
+        sel = e.parent
+        while sel is not None and not isinstance(sel, exp.Select):
+            sel = sel.parent
+        if sel is None:
+            return None
+        col = e.name.lower()
+        qual = e.table.lower() if e.table else None
+        for a, t in _from_targets(sel):
+            if qual is None or qual == a:
+                k = _kind(types(t, col))
+                if k:
+                    return k
+        frm = sel.args.get("from")
+        items = (list(frm.expressions) if frm else []) + [j.this for j in sel.args.get("joins") or []]
+        for it in items:
+            if isinstance(it, exp.Subquery) and (qual is None or qual == (it.alias or "").lower()):
+                for b in _union_branches(it.this):
+                    for x in (b.expressions if b is not None else []):
+                        if x.alias_or_name.lower() == col:
+                            k = _expr_kind(x, types)
+                            if k:
+                                return k
+    return None
+
+
+def _typed_empty(e, kind):
+    """A '' literal taken as SQL Server takes it against a number (0) or a datetime
+    (1900-01-01); a datetime literal written hh:mm:ss:fff (milliseconds after a colon)."""
+    lit = e.unalias() if isinstance(e, exp.Alias) else e
+    if not (isinstance(lit, exp.Literal) and lit.is_string):
+        return
+    if lit.this == "" and kind in ("number", "datetime"):
+        lit.replace(exp.Literal.number(0) if kind == "number" else exp.Literal.string("1900-01-01 00:00:00"))
+        return
+    m = _DT_COLON_MS.match(lit.this) if kind == "datetime" else None
+    if m:
+        # milliseconds after a colon are thousandths; rounded to SQL Server's 1/300 seconds
+        d = datetime.datetime.strptime(m.group(1).replace("-", "/").replace("T", " "), "%Y/%m/%d %H:%M:%S")
+        d += datetime.timedelta(milliseconds=round(round(int(m.group(2)) * 0.3) / 0.3))
+        lit.set("this", d.strftime("%Y-%m-%d %H:%M:%S.") + "%03d" % (d.microsecond // 1000))
+
+
+def _type_empty_strings(tree, types):
+    """SQL Server converts '' by itself where the other side of a CASE, a UNION column,
+    ISNULL/COALESCE or a comparison is a number or a datetime; PostgreSQL refuses it."""
+    if types is None:
+        return
+    for u in list(tree.find_all(exp.Union)):
+        branches = _union_branches(u)
+        if None in branches or len({len(b.expressions) for b in branches}) != 1:
+            continue
+        for i in range(len(branches[0].expressions)):
+            items = [b.expressions[i] for b in branches]
+            kind = next((k for k in (_expr_kind(e, types) for e in items) if k), None)
+            for e in items:
+                _typed_empty(e, kind)
+    for c in list(tree.find_all(exp.Case)):
+        kind = _expr_kind(c, types)
+        for b in [i.args.get("true") for i in c.args.get("ifs") or []] + [c.args.get("default")]:
+            if b is not None:
+                _typed_empty(b, kind)
+    for f in list(tree.find_all(exp.Coalesce, exp.Anonymous)):
+        if isinstance(f, exp.Anonymous) and str(f.this).upper() != "ISNULL":
+            continue
+        kind = _expr_kind(f, types)
+        for a in ([f.this] + list(f.expressions) if isinstance(f, exp.Coalesce) else list(f.expressions)):
+            _typed_empty(a, kind)
+    for c in list(tree.find_all(exp.EQ, exp.NEQ, exp.GT, exp.GTE, exp.LT, exp.LTE)):
+        _typed_empty(c.expression, _expr_kind(c.this, types))
+        _typed_empty(c.this, _expr_kind(c.expression, types))
+
+
 def _select(toks, info):
     tree = _tsql_parse(_text(toks))
     names = _output_names(tree)
     _type_union_nulls(tree, info.get("types"))
+    _type_empty_strings(tree, info.get("types"))
     sql = _pg(tree)
     lock = info.get("lock")
     if lock:
