@@ -29,7 +29,7 @@ Public Class Com01Tests
                           Encoding.Unicode)
         m_cnn = NewConnection()
         m_cnn.RunSql("DROP TABLE IF EXISTS ZT_COM01_TEST")
-        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql("CREATE TABLE ZT_COM01_TEST (KAISYA_CD varchar(4) NOT NULL, CD varchar(10) NOT NULL, NM nvarchar(20) NULL, CONSTRAINT PK_ZT_COM01_TEST PRIMARY KEY (KAISYA_CD, CD))"))
+        Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql("CREATE TABLE ZT_COM01_TEST (KAISYA_CD varchar(4) NOT NULL, CD varchar(10) NOT NULL, NM nvarchar(20) NULL, YMD datetime NULL, CONSTRAINT PK_ZT_COM01_TEST PRIMARY KEY (KAISYA_CD, CD))"))
         Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql("INSERT INTO ZT_COM01_TEST (KAISYA_CD, CD, NM) VALUES ('0001', 'A', N'商品A')"))
     End Sub
 
@@ -43,6 +43,7 @@ Public Class Com01Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         m_cnn.RollBack()
         m_cnn.RunSql("DROP TABLE IF EXISTS ZT_COM01_TEST")
+        m_cnn.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'ZTC01H'")
         m_cnn.Dispose()
         Try
             Directory.Delete(m_dir, True)
@@ -142,5 +143,66 @@ Public Class Com01Tests
         Dim ymd As String = m_cnn.GetSvrTime(True)
         Assert.Matches("^\d{4}/\d{2}/\d{2} \d{2}:\d{2}:\d{2}$", full)
         Assert.Equal(CDate(full).ToString("yyyyMMdd"), ymd)
+    End Sub
+
+    ''' <summary>'' against a number is 0 (SQL Server converts it): 109's slip lookup by number with history (DR31) has CASE … THEN 0 … ELSE '' on integer columns</summary>
+    <Fact>
+    Public Sub TSql_EmptyStringAgainstNumber_IsZero()
+        Dim saved As Object() = {FK01.gcnnMain, FK01.gstrKaiCd}
+        Try
+            FK01.gcnnMain = m_cnn
+            FK01.gstrKaiCd = "0001"
+            Dim list As New List(Of FK03Sir.gtypFK03Sir)
+            Dim msg As String = ""
+            ' no such slip: the query runs and finds nothing (15), not a failure (-255)
+            Assert.Equal(15, FK03Sir.GetDenpyoLstWithLog(987654, list, msg))
+            Assert.Equal("", msg)
+        Finally
+            FK01.gcnnMain = CType(saved(0), Com01)
+            FK01.gstrKaiCd = CStr(saved(1))
+        End Try
+    End Sub
+
+    ''' <summary>'' against a datetime is 1900-01-01: M54's list of all products UNIONs '' AS MNT_YMD_Tok with the price master's MNT_YMD</summary>
+    <Fact>
+    Public Sub TSql_EmptyStringAgainstDatetime_Is1900()
+        Dim saved As String = FK01.gstrKaiCd
+        Try
+            FK01.gstrKaiCd = "0001"
+            Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql(
+                "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, TANI_NM, TANKA_FL, KAZEI_URICD, KAZEI_SIRCD, SIYO_KBN, TUKA_CD, TRK_YMD, MNT_YMD)" &
+                " VALUES ('0001', 'ZTC01H', N'単価テスト商品', N'単価テスト商品', N'個', 'P', 'A2', 'Q2', 1, 'JPY', GETDATE(), GETDATE())"))
+            Dim cls As New CLS_M54_TokskTnk(m_cnn)
+            cls.m_Joken.Initialize()
+            cls.m_Joken.TokskCd = "ZTC01"
+            cls.m_Joken.TankaFl = "P"
+            cls.m_Joken.AllHin = True
+            cls.m_Joken.HinCd1 = "ZTC01H"
+            cls.m_Joken.HinCd2 = "ZTC01H"
+            Dim ds As New DataSet
+            Dim msg As String = ""
+            Assert.Equal(0, cls.GetTokskTnk(ds, "T", msg))
+            Dim row As DataRow = ds.Tables("T").Rows.Cast(Of DataRow).Single(Function(r) CStr(r("HIN_CD")).Trim = "ZTC01H")
+            Assert.Equal(New Date(1900, 1, 1), CDate(row("MNT_YMD_Tok")))
+        Finally
+            FK01.gstrKaiCd = saved
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A datetime read back compares equal to itself written as DR01 writes it (yyyy/MM/dd HH:mm:ss:fff, FRM_DR01_001.7.vb):
+    ''' SQL Server's literal form is read, and GETDATE keeps datetime's 1/300 s so the milliseconds read are the ones stored
+    ''' </summary>
+    <Fact>
+    Public Sub TSql_DatetimeReadBack_ComparesEqualInColonMillisecondForm()
+        For i As Integer = 1 To 5
+            Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.RunSql("UPDATE ZT_COM01_TEST SET YMD = DATEADD(ms, " & i & ", GETDATE()) WHERE CD = 'A'"))
+            Dim ds As New DataSet
+            m_cnn.ExecuteAdapter("SELECT YMD FROM ZT_COM01_TEST WHERE CD = 'A'", ds, "")
+            Dim ymd As String = CDate(ds.Tables(0).Rows(0)("YMD")).ToString("yyyy/MM/dd HH:mm:ss:fff", Globalization.DateTimeFormatInfo.InvariantInfo)
+            Dim ds2 As New DataSet
+            Assert.Equal(Com01Def.Com01Err.Ok, m_cnn.ExecuteAdapter("SELECT CD FROM ZT_COM01_TEST WHERE YMD = '" & ymd & "'", ds2, ""))
+            Assert.Equal("A", CStr(ds2.Tables(0).Rows(0)("CD")))
+        Next
     End Sub
 End Class
