@@ -58,7 +58,9 @@ Partial Public Class DepositTransferForm
     ''' Blocks the calling thread for the given milliseconds; on the UI thread the form stops
     ''' repainting and responding for that time.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #End Region
 
 #Region "  コントロール関連変数  "

@@ -120,7 +120,9 @@ Partial Public Class FRM_FK03_JYU
     ''' form stops repainting and takes no input for that time. The value is passed as a Win32
     ''' DWORD, so -1 becomes INFINITE and the thread never wakes.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #End Region
 
 #Region "Dispose"

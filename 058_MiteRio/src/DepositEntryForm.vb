@@ -160,7 +160,9 @@ Partial Public Class DepositEntryForm
     ''' Sleep blocks the thread that calls it. Called on the UI thread, the form stops repainting
     ''' and ignores input for the whole interval.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
+    Private Sub Sleep(ByVal dwMilliseconds As Int32)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 #End Region
 

@@ -207,6 +207,8 @@ Partial Public Class FRM_D81_001
     ''' Sleep blocks the calling thread for the given number of milliseconds. Called on the UI
     ''' thread, the form stops painting and taking input for that whole time.
     ''' </summary>
-    Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

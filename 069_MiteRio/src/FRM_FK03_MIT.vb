@@ -116,6 +116,8 @@ Partial Public Class FRM_FK03_MIT
   ''' DWORD, so -1 arrives as INFINITE and the call never returns. Ansi has no effect here because
   ''' no string is passed.
   ''' </summary>
-  Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+  Private Sub Sleep(ByVal dwMilliseconds As Integer)
+      System.Threading.Thread.Sleep(dwMilliseconds)
+  End Sub
 
 End Class

@@ -176,6 +176,8 @@ Partial Public Class FRM_D01_001
     ''' Blocks the calling thread for the given number of milliseconds. Called on the UI thread, it
     ''' freezes the form, including repaint, for that long.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

@@ -293,6 +293,8 @@ Partial Public Class FRM_D06_001
 	''' on the UI thread, the form stops repainting and ignores input until it returns; a
 	''' BackgroundWorker's DoWork thread can wait without freezing the screen.
 	''' </summary>
-	Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+	Private Sub Sleep(ByVal dwMilliseconds As Integer)
+		System.Threading.Thread.Sleep(dwMilliseconds)
+	End Sub
 
 End Class

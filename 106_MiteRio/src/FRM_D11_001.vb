@@ -269,6 +269,8 @@ Partial Public Class FRM_D11_001
     ''' the form stops repainting and taking input for that long. Ansi has no effect here because no
     ''' string is passed.
     ''' </summary>
-    Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

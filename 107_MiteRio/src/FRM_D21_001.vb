@@ -16,7 +16,9 @@ Partial Public Class FRM_D21_001
     ''' the form stops repainting and taking input until it returns. The argument reaches the API as
     ''' an unsigned DWORD, so -1 arrives as INFINITE and the call never returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
+    Private Sub Sleep(ByVal dwMilliseconds As Int32)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 #Region "定数"
     Private Const C_GAMEN_NAME As String = "発注入力"

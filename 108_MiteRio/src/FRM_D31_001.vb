@@ -113,7 +113,9 @@ Partial Public Class FRM_D31_001
     ''' Blocks the calling thread for the given number of milliseconds; called on the UI thread, the
     ''' form stops repainting and answering input for that long.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 #End Region
 

@@ -95,5 +95,7 @@ Partial Public Class FRM_FK03_HTU_MEI
     ''' long. The Integer is passed as an unsigned DWORD, so -1 becomes 0xFFFFFFFF, which Win32
     ''' treats as an infinite wait.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 End Class

@@ -76,7 +76,9 @@ Partial Public Class FRM_FK03_JYU_MEI
     ''' This blocks the calling thread for the given milliseconds. Called on the UI thread, the form
     ''' stops painting and responding for that time.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 #Region "受注Spread項目nBast"
 

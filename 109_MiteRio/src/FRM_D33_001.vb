@@ -84,8 +84,9 @@ Partial Public Class FRM_D33_001
     ''' milliseconds. If it is called on the UI thread, the form neither repaints nor takes input
     ''' for that time.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" _
-    (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 #Region "定数"
     Private Const C_GAMEN_NAME As String = "輸出入経費入力"

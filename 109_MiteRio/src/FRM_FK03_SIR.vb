@@ -117,7 +117,9 @@ Partial Public Class FRM_FK03_SIR
     ''' Sleep blocks the calling thread for the given number of milliseconds. On the UI thread it
     ''' freezes the form for that time.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Int32)
+    Private Sub Sleep(ByVal dwMilliseconds As Int32)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 #End Region
 
 End Class

@@ -47,8 +47,9 @@ Partial Public Class FRM_FK03_URI
     ''' thread it stops painting and input for the whole wait, so long waits belong on the
     ''' background workers.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" _
-(ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ''' <summary>
     ''' The debugger steps over this method and treats it as designer code rather than user

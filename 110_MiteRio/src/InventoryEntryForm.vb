@@ -140,6 +140,8 @@ Partial Public Class InventoryEntryForm
     ''' Blocks the calling thread for the given number of milliseconds. On the UI thread the form
     ''' stops repainting and ignores input until it returns, so call it only from worker code.
     ''' </summary>
-    Private Declare Ansi Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

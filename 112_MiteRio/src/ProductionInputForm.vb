@@ -203,6 +203,8 @@ Partial Public Class ProductionInputForm
     ''' painting and taking input for that time. The Integer goes to an unsigned DWORD, so -1
     ''' becomes INFINITE and never returns, while 0 only gives up the rest of the time slice.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

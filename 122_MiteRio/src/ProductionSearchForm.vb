@@ -87,6 +87,8 @@ Partial Public Class ProductionSearchForm
     ''' on the UI thread, the form stops processing messages for that time, so it neither repaints
     ''' nor responds to input.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class

@@ -89,6 +89,8 @@ Partial Public Class SlipSearchForm
     ''' neither repaints nor takes input for that time, so a wait goes unnoticed by the user only
     ''' when made on a worker thread.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 End Class
