@@ -24,7 +24,7 @@ Public Class FRM_M67_002
             btnPrint.Visible = False
 
             ''V2.5 EXCEL存在チェック
-            m_ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = System.Type.GetType("Excel.Application, Excel")
             ' Without a registered Excel the Excel button stays disabled, even though the workbook
             ' itself is written through EPPlus.
             If m_ExcelType Is Nothing Then

@@ -28,9 +28,9 @@ Public Class FRM_M09_002
             'フォームの表示
             btnPreview.Visible = False      'プレビューは非表示
             btnPrint.Visible = False
-            ' GetTypeFromProgID returns Nothing when Excel is not registered, and Excel output is
+            ' Type.GetType returns Nothing when the Excel stand-in is absent, and Excel output is
             ' then disabled.
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
             If m_ExcelType Is Nothing Then
                 btnExcel.Enabled = False
             End If

@@ -49,7 +49,7 @@ Public Class FRM_M24_003
             ' btnDesignXls_Click opens it from gstrXlsDirNm.
             m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
             'MSExcel使用可能チェック
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
             If m_ExcelType Is Nothing Then
                 If Me.TabControl1.TabPages.Count > 1 Then
                     Me.TabControl1.TabPages.RemoveAt(1)

@@ -56,7 +56,7 @@ Public Class FRM_M32_002
             ' name "B" give FkHb_ListFmtA1_B.xlsx, looked up in gstrXlsDirNm.
             m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
             'エクセルがインストールされていない場合はエクセルタブを表示しない
-            m_ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = System.Type.GetType("Excel.Application, Excel")
             ' When no Excel ProgID is registered, the design tab is removed and Excel output is
             ' disabled. Preview, print and text output remain.
             If m_ExcelType Is Nothing Then

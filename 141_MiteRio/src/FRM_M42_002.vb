@@ -59,7 +59,7 @@ Public Class FRM_M42_002
             ' The template name follows the running program; for example, ID "A1" and name "B"
             ' give "FkHb_ListFmtA1_B.xlsx", looked up under gstrXlsDirNm.
             m_ExcelTemplateNm = "FkHb_ListFmt" & FK01.gstrPgID & "_" & FK01.gstrPgNm & ".xlsx"
-            m_ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = System.Type.GetType("Excel.Application, Excel")
             If m_ExcelType Is Nothing Then
                 ' Without a registered Excel.Application, the design tab (index 1) is removed,
                 ' taking the template and layout controls with it, and Excel export is disabled.

@@ -48,7 +48,7 @@ Public Class ProductPrintSettingsForm
             '印刷ファイル名(フル)を作成、存在チェック
             m_ExcelTemplateNm = "FkHb_ListFmt" & gstrPgID & "_" & gstrPgNm & ".xlsx"
             'EXCEL操作のため
-            m_ExcelType = System.Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = System.Type.GetType("Excel.Application, Excel")
             If m_ExcelType Is Nothing Then
                 TabControl1.TabPages.RemoveAt(1)
                 btnExcel.Enabled = False

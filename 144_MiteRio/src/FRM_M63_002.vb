@@ -18,7 +18,7 @@ Public Class FRM_M63_002
 
             ' The workbook is written with EPPlus, but the button is disabled when Excel is not
             ' registered because the saved file is opened through the shell afterwards.
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
             If m_ExcelType Is Nothing Then
                 btnExcel.Enabled = False
             End If

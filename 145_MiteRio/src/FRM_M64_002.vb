@@ -40,7 +40,7 @@ Public Class FRM_M64_002
             btnText.Enabled = True
 
             'Excelがインストールされているか確認(エクセル出力・テキスト出力後に開くため)
-            m_ExcelType = Type.GetTypeFromProgID("Excel.Application")
+            m_ExcelType = Type.GetType("Excel.Application, Excel")
 
             If m_ExcelType Is Nothing Then
                 'Excel無し→エクセル出力は不可
