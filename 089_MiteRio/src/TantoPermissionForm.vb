@@ -419,7 +419,7 @@ Public Class TantoPermissionForm
                     ' parses to find the entry again. For example, "3,1" is the second operation
                     ' of the fourth screen in m_kengen. Changing the order of m_kengen while its
                     ' items are shown breaks this link.
-                    _ListViewItem.SubItems(0).Name = i.ToString & "," & x.ToString
+                    _ListViewItem.Name = i.ToString & "," & x.ToString
                     _ListViewItem.Checked = m_kengen.Item(i).SubItem.Item(x).KengenOn
                     Me.lstView.Items.Add(_ListViewItem)
                 Next
