@@ -11,8 +11,9 @@ GO
 INSERT INTO App_WR01_UNYO (UNYO_ID, ST_USER, ST_KEY) VALUES ('1', 'miterio', 'bWl0ZXJpby1sb2NhbC1maWxlLXNoYXJlLXN0YW5kLWlu');
 GO
 
--- 契約者のメール設定
-INSERT INTO App_WR01_UNYO_K (KEIYAKU_ID_K, MAIL, MAIL_ACCOUNT, MAIL_PASS, SMTP_SERVER, MAIL_PORT, MAIL_SECURITY, INIT_PASS, HASH_PASS) VALUES ('001', 'miterio@localhost', 'miterio@localhost', 'smtp-standin', '127.0.0.1', 2525, 0, '', '');
+-- 契約者のメール設定 and the initial password new WebReport users get (037 F92 sends INIT_PASS in the mail and
+-- stores HASH_PASS as the user's PASSWORD; no code here hashes or checks it: HASH_PASS is SHA-256 of INIT_PASS, hex)
+INSERT INTO App_WR01_UNYO_K (KEIYAKU_ID_K, MAIL, MAIL_ACCOUNT, MAIL_PASS, SMTP_SERVER, MAIL_PORT, MAIL_SECURITY, INIT_PASS, HASH_PASS) VALUES ('001', 'miterio@localhost', 'miterio@localhost', 'smtp-standin', '127.0.0.1', 2525, 0, 'miterio-init', '76c0690f63aa064d8ba8288632e05640ef351735452a57293d5fce6f991f285f');
 GO
 -- The mail texts (件名, 本文, 署名) of the contract 001 that 037 (01_UserCreate: a new WebReport user) and 039
 -- (04_ChoboKokai: a document published) read by Title
