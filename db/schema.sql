@@ -18,6 +18,7 @@ CREATE TABLE C01_TANMATU (
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
     MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0,
     CONSTRAINT PK_C01_TANMATU PRIMARY KEY (RISID)
 )
 GO
@@ -1016,7 +1017,8 @@ CREATE TABLE D34_HAIFU (
     TRADE_COST_FL int NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3641,7 +3643,8 @@ CREATE TABLE R11_URINYUKN (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3662,7 +3665,8 @@ CREATE TABLE R12_SEIQ (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3677,7 +3681,8 @@ CREATE TABLE R13_KAISYU_YOTEI (
     DATA_NO int NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3700,7 +3705,8 @@ CREATE TABLE R14_URINYUKNMAE (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3729,7 +3735,8 @@ CREATE TABLE R21_SIRSHA (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3750,7 +3757,8 @@ CREATE TABLE R22_SIHA (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3766,7 +3774,8 @@ CREATE TABLE R23_KESAI_YOTEI (
     DATA_NO int NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3789,7 +3798,8 @@ CREATE TABLE R24_SIRSHAMAE (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3855,7 +3865,8 @@ CREATE TABLE R33_LOT (
     ORG_LOT_RENBAN nvarchar(400) NULL DEFAULT '',
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3882,7 +3893,8 @@ CREATE TABLE R33_LOT_RIREKI (
     SUR_TANI_NM_BF nvarchar(400) NULL DEFAULT '',
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
