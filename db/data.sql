@@ -3,10 +3,12 @@
 -- fiscal years from 2026/04/01 (ten, to 2036/03/31), numbering per slip class, slip kinds, tax codes, company-wide
 -- settings (C15_UNYO with PG_ID and TAN_CD blank) and the program list the menu reads.
 -- The rows of the tables that a new company is copied from (093 C01) stand once more under the
--- template company code 9999 (規定値), which has no M02_KAISYA row.
+-- template company code 9999 (規定値), with its M02_KAISYA row (programs started for it, as the menu's 会社追加
+-- starts 093 C01, read it; 093 lists no company 9999).
 
 -- 会社
 INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM, KAISYA_RM, KAISYA_KM, POST_NO, ADR1, ADR2, TELNO, FAXNO, MAIL, URL, KOZA_CD, TAXINVOICE_NO, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES ('0001', N'サンプル商事株式会社', N'サンプル商事', N'ｻﾝﾌﾟﾙｼｮｳｼﾞ', '100-0001', N'東京都千代田区1-1-1', '', '03-0000-0000', '03-0000-0001', '', '', '', '', 0, '9999', '2026-04-01 00:00:00', '2026-04-01 00:00:00');
+INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM, KAISYA_RM, KAISYA_KM, POST_NO, ADR1, ADR2, TELNO, FAXNO, MAIL, URL, KOZA_CD, TAXINVOICE_NO, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES ('9999', N'規定値', N'規定値', N'ｷﾃｲﾁ', '', '', '', '', '', '', '', '', '', 0, '9999', '2026-04-01 00:00:00', '2026-04-01 00:00:00');
 GO
 
 -- 事業所
