@@ -163,21 +163,23 @@ Module OrderSlipReport
             End If
 
             '見積依頼書№
+            ' Slip numbers are stored right-aligned in 9 characters (D21/D06's save), so the bounds are
+            ' padded the same way before the text comparison, as DL02 does.
             If udtJoken.DispatchNoFrom.Trim <> "" Then
                 ' Whitespace-only input is skipped here. Trim needs the field to hold a string,
                 ' not Nothing, which Initialize ensures.
-                m_JokenSql.AppendLine(" H.HTU_NO >= " & "'" & Com06_ForSql(udtJoken.DispatchNoFrom, False) & "' AND ")
+                m_JokenSql.AppendLine(" H.HTU_NO >= " & "'" & Com06_ForSql(udtJoken.DispatchNoFrom.Trim.PadLeft(9), False) & "' AND ")
             End If
             If udtJoken.DispatchNoTo.Trim <> "" Then
-                m_JokenSql.AppendLine(" H.HTU_NO <= " & "'" & Com06_ForSql(udtJoken.DispatchNoTo, False) & "' AND ")
+                m_JokenSql.AppendLine(" H.HTU_NO <= " & "'" & Com06_ForSql(udtJoken.DispatchNoTo.Trim.PadLeft(9), False) & "' AND ")
             End If
 
             '受注№
             If udtJoken.OrderNoFrom.Trim <> "" Then
-                m_JokenSql.AppendLine(" H.JYU_NO >= " & "'" & Com06_ForSql(udtJoken.OrderNoFrom, False) & "' AND ")
+                m_JokenSql.AppendLine(" H.JYU_NO >= " & "'" & Com06_ForSql(udtJoken.OrderNoFrom.Trim.PadLeft(9), False) & "' AND ")
             End If
             If udtJoken.OrderNoTo.Trim <> "" Then
-                m_JokenSql.AppendLine(" H.JYU_NO <= " & "'" & Com06_ForSql(udtJoken.OrderNoTo, False) & "' AND ")
+                m_JokenSql.AppendLine(" H.JYU_NO <= " & "'" & Com06_ForSql(udtJoken.OrderNoTo.Trim.PadLeft(9), False) & "' AND ")
             End If
 
             '発行日

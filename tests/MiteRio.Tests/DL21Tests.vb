@@ -12,7 +12,7 @@ Imports Xunit
 ''' 画面は Main と同じく New OrderSheetForm で作って表示し、仕入先を入れて検索ボタン、発行ボタンを押す（表示が要る：xvfb-run）。
 ''' プレビューは開いたところで Excel に書き出して閉じる。帳票のひな形は bin/ の FkHb_ListFmtDL21_注文書.xlsx（setup/ から）。
 ''' SQL Server の代替（stubs/sqlserver、127.0.0.1、既定ポート 1433、MSSQL_PORT で変更）と db/ の基本データが前提。
-''' 会社 0001・担当者 9999 で、仕入先 ZP21S と発注伝票 921001 を作り、後で消す。
+''' 会社 0001・担当者 9999 で、仕入先 ZP21S と発注伝票 921001（発注No は D21 が保存するとおり 9 桁右詰め）を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
 Public Class DL21Tests
@@ -28,7 +28,7 @@ Public Class DL21Tests
 
         Ins("M42_SIRSK", "SIRSK_CD,SIRSK_NM1,KEISYO_NM,GAIKOKU_FL,CNTER", "ZP21S", "Ｚ発注先", "御中", 0, 0)
         Ins("D21_HTU_HD", "HDATA_NO,HTU_NO,DEN_YMD,SIRSK_CD,SIRSK_NM1,NOUKI_YMD,KENMEI,DENHA_FL,CHECK_FL,CNTER,INPMAN",
-            C_HDATA_NO, CStr(C_HDATA_NO), "20261214", "ZP21S", "Ｚ発注先", "20261220", "Z件名", 0, 0, 0, "9999")
+            C_HDATA_NO, CStr(C_HDATA_NO).PadLeft(9), "20261214", "ZP21S", "Ｚ発注先", "20261220", "Z件名", 0, 0, 0, "9999")
         Ins("D22_HTU_BD", "HDATA_NO,HMEI_SEQ,DENKU_CD,HIN_CD,LINE_NO,SUR,TANKA,KIN,JUR,HIN_NM1,KIKAKU,TANI_NM,BIKOU,BIKOU2,CHECK_MK,CNTER",
             C_HDATA_NO, 1, "010", "ZP21H1", 1, 10D, 1500D, 15000D, 0D, "Ｚ商品１", "規格Ａ", "個", "", "", 0, 0)
         Ins("D22_HTU_BD", "HDATA_NO,HMEI_SEQ,DENKU_CD,HIN_CD,LINE_NO,SUR,TANKA,KIN,JUR,HIN_NM1,KIKAKU,TANI_NM,BIKOU,BIKOU2,CHECK_MK,CNTER",
@@ -75,7 +75,7 @@ Public Class DL21Tests
             Ctl(Of Button)(f, "btnSearch").PerformClick()
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
             Assert.Equal(1, sh.RowCount)
-            Assert.Equal(CStr(C_HDATA_NO), sh.Cells(0, 1).Text)
+            Assert.Equal(CStr(C_HDATA_NO), sh.Cells(0, 1).Text.Trim)
 
             'プレビューが開いたら Excel に書き出して閉じる
             Using t As New Timer With {.Interval = 200}
@@ -116,6 +116,20 @@ Public Class DL21Tests
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_HDATA_NO))
         Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("DENHA_FL")))
         Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("CHECK_FL")))
+    End Sub
+
+    <Fact>
+    Public Sub Search_FindsOrderByItsNumberRange()
+        Using f As New OrderSheetForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtHtuNoFr").Text = CStr(C_HDATA_NO)
+            Ctl(Of Control)(f, "txtHtuNoTo").Text = CStr(C_HDATA_NO)
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            Assert.Equal(1, sh.RowCount)
+            Assert.Equal(CStr(C_HDATA_NO), sh.Cells(0, 1).Text.Trim)
+        End Using
     End Sub
 
 End Class
