@@ -18,6 +18,7 @@ CREATE TABLE C01_TANMATU (
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
     MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0,
     CONSTRAINT PK_C01_TANMATU PRIMARY KEY (RISID)
 )
 GO
@@ -1016,7 +1017,8 @@ CREATE TABLE D34_HAIFU (
     TRADE_COST_FL int NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3145,11 +3147,15 @@ CREATE TABLE M65_HIN_ZAIKO_TNK (
     KAISYA_CD nvarchar(50) NOT NULL DEFAULT '',
     HIN_CD nvarchar(50) NOT NULL DEFAULT '',
     ZAIKO_YM nvarchar(50) NOT NULL DEFAULT '',
-    JUR_ZAIKO_TANKA decimal(19,4) NULL DEFAULT 0,
     SUR_ZAIKO_TANKA decimal(19,4) NULL DEFAULT 0,
-    ZAIKO_KIN decimal(19,4) NULL DEFAULT 0,
-    ZAIKO_JUR decimal(19,4) NULL DEFAULT 0,
+    JUR_ZAIKO_TANKA decimal(19,4) NULL DEFAULT 0,
     ZAIKO_SUR decimal(19,4) NULL DEFAULT 0,
+    ZAIKO_JUR decimal(19,4) NULL DEFAULT 0,
+    ZAIKO_KIN decimal(19,4) NULL DEFAULT 0,
+    TRK_YMD datetime NULL,
+    MNT_YMD datetime NULL,
+    INPMAN nvarchar(50) NULL DEFAULT '',
+    CNTER int NOT NULL DEFAULT 0,
     CONSTRAINT PK_M65_HIN_ZAIKO_TNK PRIMARY KEY (KAISYA_CD, HIN_CD, ZAIKO_YM)
 )
 GO
@@ -3641,7 +3647,8 @@ CREATE TABLE R11_URINYUKN (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3662,7 +3669,8 @@ CREATE TABLE R12_SEIQ (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3677,7 +3685,8 @@ CREATE TABLE R13_KAISYU_YOTEI (
     DATA_NO int NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3700,7 +3709,8 @@ CREATE TABLE R14_URINYUKNMAE (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3729,7 +3739,8 @@ CREATE TABLE R21_SIRSHA (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3750,7 +3761,8 @@ CREATE TABLE R22_SIHA (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3766,7 +3778,8 @@ CREATE TABLE R23_KESAI_YOTEI (
     DATA_NO int NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3789,7 +3802,8 @@ CREATE TABLE R24_SIRSHAMAE (
     ZEIRIT decimal(19,4) NULL DEFAULT 0,
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3855,7 +3869,8 @@ CREATE TABLE R33_LOT (
     ORG_LOT_RENBAN nvarchar(400) NULL DEFAULT '',
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
@@ -3882,14 +3897,15 @@ CREATE TABLE R33_LOT_RIREKI (
     SUR_TANI_NM_BF nvarchar(400) NULL DEFAULT '',
     INPMAN nvarchar(50) NULL DEFAULT '',
     TRK_YMD datetime NULL,
-    MNT_YMD datetime NULL
+    MNT_YMD datetime NULL,
+    CNTER int NOT NULL DEFAULT 0
 )
 GO
 
 CREATE TABLE WC30_DEL_DENPYO (
-    DATA_NO int NULL DEFAULT 0,
+    KAISYA_CD nvarchar(50) NULL DEFAULT '',
     DEN_BNR_CD nvarchar(50) NULL DEFAULT '',
-    KAISYA_CD nvarchar(50) NULL DEFAULT ''
+    DATA_NO int NULL DEFAULT 0
 )
 GO
 
