@@ -1,0 +1,175 @@
+Option Explicit On
+
+Imports System.ComponentModel
+Imports System.Data.SqlClient
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 109 輸出入経費入力（D33）：仕入入力（D31）で入れた仕入伝票に経費2行を配賦すること。
+''' 画面は Main と同じく New FRM_D33_001 で作って表示し、仕入先を入れて Enter（明細入力へ）、配賦先仕入伝票No・経費の商品と金額を入れて
+''' 画面の Validating を呼び、再配賦ボタンを押して F5 の処理を呼ぶ（表示が要る：xvfb-run）。保存した伝票は修正（F8）で伝票Noを入れて
+''' 離れる（Validating）だけで開く。配賦先の仕入伝票は D31 の画面で作る。
+''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。会社 0001・担当者 9999 で、仕入先・商品はコード ZT33 で始まる行を作り、
+''' その仕入先の伝票（と配賦・受払の行）とともに後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class D33Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_SIR As String = "ZT33A"
+    Private Const C_HIN As String = "ZT33H"
+    Private Const C_KEI As String = "ZT33K"
+
+    Public Sub New()
+        MyBase.New("D33", C_KAI)
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        Const C_MINE As String = "(SELECT DATA_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT33%')"
+        FK01.gcnnMain.RunSql("DELETE FROM D34_HAIFU WHERE KAISYA_CD = @kai AND (DATA_NO IN " & C_MINE & " OR MOTO_DATA_NO IN " & C_MINE & ")", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"R21_SIRSHA", "R22_SIHA", "R24_SIRSHAMAE", "R31_SOUKO_HIN", "R33_LOT"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DEN_BNR_CD = '1' AND DATA_NO IN " & C_MINE, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each tbl As String In New String() {"R23_KESAI_YOTEI", "DR32_SIR_BD_LOG", "DR31_SIR_HD_LOG", "D32_SIR_BD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_MINE, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    ''' <summary>仕入先（掛・月末締・円）と商品（仕入する品と経費の品）</summary>
+    Private Shared Sub AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, SIME_YMD1, OYA_FL, GENKAKE_FL, TAX_PROC_FL, TUKA_CD, SIRSK_SYUBETU, SHA_FL, FB_TESURYO, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @nm, @nm, 1, 99, 1, 1, 0, 'JPY', '0', '0', '0', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR), New SqlParameter("@nm", "経費テスト仕入先"))))
+        For Each cd As String In New String() {C_HIN, C_KEI}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+                "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KAZEI_SIRCD, KAZEI_URICD, HIRI_SUR, SIYO_KBN, TANI_NM, JUR_TANI_NM, G_TANKA_FL, TUKA_CD, TRK_YMD, MNT_YMD)" &
+                " VALUES (@kai, @cd, @nm, @nm, 'Q2', 'A2', 1, 1, '個', 'kg', 'P', 'JPY', GETDATE(), GETDATE())",
+                0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", cd), New SqlParameter("@nm", "経費テスト" & cd))))
+        Next
+    End Sub
+
+    ''' <summary>D31 の画面で仕入伝票（商品 10 個 × 500 円）を作り、その伝票No</summary>
+    Private Function AddPurchaseThroughD31() As Integer
+        Using f As New FRM_D31_001()
+            f.Show()
+            Application.DoEvents()
+            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+            sir.Text = C_SIR
+            sir.Modified = True
+            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+            tan.Text = "9999"
+            tan.Modified = True
+            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spd1").ActiveSheet
+            sh.Cells(0, 3).Value = C_HIN
+            Assert.Equal(0, FK02.FK02_Search_Hin(C_HIN, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0))
+            Invoke(f, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True)
+            sh.Cells(1, 10).Value = 10D
+            Invoke(f, "SpdInput_On_Sur", 0, True)
+            sh.Cells(1, 13).Value = 500D
+            Invoke(f, "SpdInput_On_Tanka", 0, True)
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT DEN_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", ds, "D31",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR)))
+        Return CInt(ds.Tables("D31").Rows(0)("DEN_NO"))
+    End Function
+
+    Private Shared Sub Validate(ByVal PI_Form As Form, ByVal PI_Handler As String, ByVal PI_Ctl As Control)
+        Invoke(PI_Form, PI_Handler, PI_Ctl, New CancelEventArgs())
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub F5_ExpensesSpreadOverPurchase_ThenOpensByNumber()
+        AddMasters()
+        Dim sirDenNo As Integer = AddPurchaseThroughD31()
+        Dim msgs As List(Of String)
+        Using f As New FRM_D33_001()
+            f.Show()
+            Application.DoEvents()
+            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+            sir.Text = C_SIR
+            sir.Modified = True
+            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            '配賦先仕入伝票No を入れて離れる：明細（配賦先の仕入明細）が出る
+            Dim sdn As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirDenNo")
+            sdn.Text = CStr(sirDenNo)
+            sdn.Modified = True
+            Validate(f, "txtSirDenNo_Validating", sdn)
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spd1").ActiveSheet
+            Assert.NotEqual(0, sh.RowCount)
+            '経費2行：関税 1,000 と諸経費 500。合計は金額を離れるたびに変わる
+            For i As Integer = 1 To 2
+                Dim hin As Ctl_GcCdBox = Ctl(Of Ctl_GcCdBox)(f, "txtHinCd_" & i)
+                hin.Text = C_KEI
+                hin.Modified = True
+                Validate(f, "txtHinCd_1_Validating", hin)
+            Next
+            Dim kin1 As Ctl_GcColorNum = Ctl(Of Ctl_GcColorNum)(f, "txtKin_1")
+            kin1.Value = 1000D
+            kin1.Modified = True
+            Validate(f, "txtKin_1_Validating", kin1)
+            Assert.Equal("1,000", Ctl(Of Label)(f, "lblKeihiGokei").Text)
+            Ctl(Of RadioButton)(f, "radSyokeihi_2").Checked = True
+            Dim kin2 As Ctl_GcColorNum = Ctl(Of Ctl_GcColorNum)(f, "txtKin_2")
+            kin2.Value = 500D
+            kin2.Modified = True
+            Validate(f, "txtKin_1_Validating", kin2)
+            Assert.Equal("1,000", Ctl(Of Label)(f, "lblKeihiKanzei").Text)
+            Assert.Equal("500", Ctl(Of Label)(f, "lblKeihiSyokeihi").Text)
+            Assert.Equal("1,500", Ctl(Of Label)(f, "lblKeihiGokei").Text)
+            '再配賦：経費が配賦先の明細に載る
+            Ctl(Of Button)(f, "btnSaihaifu").PerformClick()
+            Assert.Equal("0", Ctl(Of Label)(f, "lblHaifuGap_Kanzei").Text)
+            Assert.Equal("0", Ctl(Of Label)(f, "lblHaifuGap_Keihi").Text)
+            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+            tan.Text = "9999"
+            tan.Modified = True
+            Validate(f, "txtTanCd_Validating", tan)
+            Ctl(Of Ctl_GcColorNum)(f, "txtZei").Value = 150D
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, P.HAIFU_KIN, P.TRADE_COST_FL, B.HAIFU_KIN AS MOTO_KIN FROM D31_SIR_HD H" &
+                                     " INNER JOIN D34_HAIFU P ON P.KAISYA_CD = H.KAISYA_CD AND P.MOTO_DATA_NO = H.DATA_NO" &
+                                     " INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = P.KAISYA_CD AND B.DATA_NO = P.DATA_NO AND B.MEI_SEQ = P.MEI_SEQ" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd AND H.DEN_NO <> @no ORDER BY P.TRADE_COST_FL", ds, "D34",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR), New SqlParameter("@no", sirDenNo))
+        Dim rows As DataRowCollection = ds.Tables("D34").Rows
+        Assert.True(rows.Count > 0, String.Join(" / ", msgs))
+        Assert.Equal(1500D, rows.Cast(Of DataRow).Sum(Function(r) CDec(r("HAIFU_KIN"))))
+        Assert.Equal(1500D, CDec(rows(0)("MOTO_KIN")))
+        Dim denNo As String = CStr(rows(0)("DEN_NO"))
+
+        '修正（F8）で伝票Noを入れて Tab で離れると伝票が開く
+        Using f As New FRM_D33_001()
+            f.Show()
+            Application.DoEvents()
+            Invoke(f, "SubF8Syori")
+            Dim dn As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNo")
+            dn.Text = denNo
+            dn.Modified = True
+            Validate(f, "txtDenNo_Validating", dn)
+            Application.DoEvents()
+            Assert.Equal(denNo, dn.Text.Trim)
+            Assert.Equal(1000D, CDec(Ctl(Of Ctl_GcColorNum)(f, "txtKin_1").Value))
+            Assert.Equal("1,500", Ctl(Of Label)(f, "lblKeihiGokei").Text)
+            Assert.Equal(CStr(sirDenNo), Ctl(Of Ctl_GcColorText)(f, "txtSirDenNo").Text.Trim)
+        End Using
+    End Sub
+
+End Class
