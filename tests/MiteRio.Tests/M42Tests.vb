@@ -1,4 +1,4 @@
-Option Explicit On
+﻿Option Explicit On
 
 Imports System.Data.SqlClient
 Imports System.Reflection
@@ -99,6 +99,69 @@ Public Class M42Tests
         Dim r2 As DataRow = ReadRow("ZQ141")
         Assert.Equal("ZQ RM2", r2("SIRSK_RM").ToString.Trim)
         Assert.Equal(1, CInt(r2("CNTER")))
+    End Sub
+
+    ''' <summary>
+    ''' 印刷ダイアログ（FRM_M42_002）のプレビュー：ひな形 FkHb_ListFmtM42_仕入先登録.xlsx の仕入先リストに、範囲の仕入先が
+    ''' 1 件 3 行ずつ並ぶ（ひな形が無い・マークが無いとメッセージが出る）。プレビューは開いたところで Excel に書き出して閉じる。
+    ''' </summary>
+    <Fact>
+    Public Sub PrintPreview_ListsSuppliersInTemplate()
+        For Each cd As String In New String() {"ZQ142", "ZQ143"}
+            FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_YMD1, KAISYU_CD1, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, @cd, @nm, @rm, @cd, 99, '0001', 0, '9999', @d, @d)",
+                                 0, New SqlParameter("@d", Now), New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", cd), New SqlParameter("@nm", cd & " 商事"), New SqlParameter("@rm", cd & "RM"))
+        Next
+        FK01.gstrPgNm = "仕入先登録"
+        FK01.gstrMyTmpDirNm = m_dir
+        FK01.gstrXlsDirNm = IO.Path.GetDirectoryName(GetType(M42Tests).Assembly.Location)
+        'Main と同じく仕入先マスタクラスを作っておく（MDL_M42_Main は Friend）
+        Dim asm As Assembly = GetType(FRM_M42_002).Assembly
+        asm.GetType("MiteRio.MDL_M42_Main").GetField("m_clsSirsk").SetValue(Nothing, New CLS_M42_Sirsk(FK01.gcnnMain))
+        Dim msgs As New List(Of String)
+        Dim previews As Integer = 0
+        Using f As New FRM_M42_002()
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                            If TypeOf frm Is FRM_COM01_Preview Then
+                                previews += 1
+                                CType(frm, FRM_COM01_Preview).ExcelOutDirect()
+                            Else
+                                Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                            End If
+                            frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        Next
+                    End Sub
+                t.Start()
+                f.Show()
+                For i As Integer = 1 To 20
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Next
+                'Excel.Application の型を探すところ（別の課題）で Load が止まっても、印刷デザインの設定を保存すれば印刷できる
+                msgs.Clear()
+                Ctl(Of Control)(f, "txtDesignSheetNm").Text = "仕入先リスト"
+                CallByName(Ctl(Of Control)(f, "txtDesignStartRow"), "Value", CallType.Let, 6D)
+                CallByName(Ctl(Of Control)(f, "txtDesignItemRow"), "Value", CallType.Let, 3D)
+                CallByName(Ctl(Of Control)(f, "txtDesignPageRow"), "Value", CallType.Let, 68D)
+                Invoke(f, "btnDesignTekiyou_Click", Nothing, EventArgs.Empty)
+                Ctl(Of Control)(f, "txtCd1").Text = "ZQ142"
+                Ctl(Of Control)(f, "txtCd2").Text = "ZQ143"
+                Ctl(Of Button)(f, "btnPreview").PerformClick()
+            End Using
+        End Using
+        Assert.Empty(msgs)
+        Assert.Equal(1, previews)
+        Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(IO.Path.Combine(m_dir, "仕入先登録.xlsx")))
+            Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets("仕入先リスト")
+            Dim cd As OfficeOpenXml.ExcelRangeBase = ws.Cells.First(Function(c) "ZQ142".Equals(c.Value))
+            Assert.Equal("ZQ143", CStr(ws.Cells(cd.Start.Row + 3, cd.Start.Column).Value))     '次の仕入先は 3 行下
+            Assert.Contains(ws.Cells.Select(Function(c) CStr(c.Value)), Function(v) v = "ZQ143 商事")
+            Assert.DoesNotContain(ws.Cells.Select(Function(c) CStr(c.Value)), Function(v) v IsNot Nothing AndAlso v.StartsWith("**"))
+        End Using
     End Sub
 
 End Class
