@@ -31,7 +31,7 @@ fi
 if ! pg_lsclusters -h | grep -q .; then
     pg_createcluster "$(ls /usr/lib/postgresql | sort -n | tail -1)" main >/dev/null
 fi
-set -- $(pg_lsclusters -h | head -1)
+set -- $(pg_lsclusters -h | awk '$3 == 5432' | head -1)
 PGVER=$1; PGCLUSTER=$2
 if [ "$4" != "online" ]; then
     pg_ctlcluster "$PGVER" "$PGCLUSTER" start

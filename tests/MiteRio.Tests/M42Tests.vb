@@ -1,4 +1,4 @@
-﻿Option Explicit On
+Option Explicit On
 
 Imports System.Data.SqlClient
 Imports System.Reflection
@@ -108,7 +108,7 @@ Public Class M42Tests
     <Fact>
     Public Sub PrintPreview_ListsSuppliersInTemplate()
         For Each cd As String In New String() {"ZQ142", "ZQ143"}
-            FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_YMD1, KAISYU_CD1, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, @cd, @nm, @rm, @cd, 99, '0001', 0, '9999', @d, @d)",
+            FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_YMD1, KAISYU_CD1, SIYO_KBN, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, @cd, @nm, @rm, @cd, 99, '0001', 1, 0, '9999', @d, @d)",
                                  0, New SqlParameter("@d", Now), New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", cd), New SqlParameter("@nm", cd & " 商事"), New SqlParameter("@rm", cd & "RM"))
         Next
         FK01.gstrPgNm = "仕入先登録"
@@ -141,7 +141,7 @@ Public Class M42Tests
                     Application.DoEvents()
                     Threading.Thread.Sleep(20)
                 Next
-                'Excel.Application の型を探すところ（別の課題）で Load が止まっても、印刷デザインの設定を保存すれば印刷できる
+                '印刷デザインの設定を保存して印刷する
                 msgs.Clear()
                 Ctl(Of Control)(f, "txtDesignSheetNm").Text = "仕入先リスト"
                 CallByName(Ctl(Of Control)(f, "txtDesignStartRow"), "Value", CallType.Let, 6D)
