@@ -5,6 +5,7 @@
 ' FitsLength (overridden by the controls) and then to the TextChanging event before it is applied.
 Imports System.ComponentModel
 Imports System.Drawing
+Imports System.Reflection
 Imports System.Windows.Forms
 
 Namespace GrapeCity.Win.Editors
@@ -125,6 +126,30 @@ Namespace GrapeCity.Win.Editors
                 Return _sideButtons
             End Get
         End Property
+
+        ''' <summary>
+        ''' The side buttons stand beside the text, not over it: the text (right-aligned numbers above all) ends
+        ''' left of the visible buttons. Mono's TextBox keeps its right text margin in its document (set from the
+        ''' border style), so the buttons' width is added there; where there is no such field nothing is done.
+        ''' </summary>
+        Friend Sub KeepTextBesideButtons()
+            Dim doc = GetType(TextBoxBase).GetField("document", BindingFlags.Instance Or BindingFlags.NonPublic)?.GetValue(Me)
+            Dim margin = doc?.GetType().GetField("right_margin", BindingFlags.Instance Or BindingFlags.NonPublic)
+            If margin Is Nothing Then Return
+            doc.GetType().GetMethod("UpdateMargins", BindingFlags.Instance Or BindingFlags.NonPublic)?.Invoke(doc, Nothing)
+            Dim w = 0
+            For Each b In _sideButtons
+                If b.ButtonControl IsNot Nothing AndAlso b.Visible = ButtonVisibility.ShowAlways Then w += b.ButtonControl.Width
+            Next
+            margin.SetValue(doc, CInt(margin.GetValue(doc)) + w)
+            doc.GetType().GetMethod("RecalculateAlignments", BindingFlags.Instance Or BindingFlags.NonPublic)?.Invoke(doc, Nothing)
+            Invalidate()
+        End Sub
+
+        Protected Overrides Sub OnBorderStyleChanged(e As EventArgs)
+            MyBase.OnBorderStyleChanged(e)
+            KeepTextBesideButtons()
+        End Sub
 #End Region
 
 #Region "colours"

@@ -53,6 +53,7 @@ Namespace GrapeCity.Win.Editors
             Set(value As ButtonVisibility)
                 _visible = value
                 If ButtonControl IsNot Nothing Then ButtonControl.Visible = (value = ButtonVisibility.ShowAlways)
+                Owner?.KeepTextBesideButtons()
             End Set
         End Property
 
@@ -85,11 +86,14 @@ Namespace GrapeCity.Win.Editors
             ButtonControl.Visible = (_visible = ButtonVisibility.ShowAlways)
             ButtonControl.Enabled = _enabled
             If Not owner.Controls.Contains(ButtonControl) Then owner.Controls.Add(ButtonControl)
+            owner.KeepTextBesideButtons()
         End Sub
 
         Friend Sub Detach()
+            Dim was = Owner
             If Owner IsNot Nothing AndAlso ButtonControl IsNot Nothing Then Owner.Controls.Remove(ButtonControl)
             Owner = Nothing
+            was?.KeepTextBesideButtons()
         End Sub
     End Class
 
