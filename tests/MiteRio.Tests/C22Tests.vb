@@ -89,4 +89,57 @@ Public Class C22Tests
         Assert.True(System.IO.File.Exists(Path.Combine(m_dir, "uri_bak.txt")))
     End Sub
 
+    ''' <summary>売上を2伝票（今日と前日の売上日）取り込む。取り込んだ伝票の伝票No（売上日順）を返す</summary>
+    Private Function ImportTwoSlips() As List(Of Integer)
+        AddMasters()
+        Dim file As String = Path.Combine(m_dir, "uri2.csv")
+        System.IO.File.WriteAllText(file, Today.ToString("yyyyMMdd") & "," & C_TOK & "," & C_HIN & ",0001,5,5000" & vbCrLf &
+                                          Today.AddDays(-1).ToString("yyyyMMdd") & "," & C_TOK & "," & C_HIN & ",0001,2,2000" & vbCrLf, Encoding.GetEncoding(932))
+        Using f As New FRM_C22_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_ColorRadio)(f, "radImp_Uri").Checked = True
+            Ctl(Of Ctl_ColorCheck)(f, "chkKoumokuId").Checked = False
+            Ctl(Of Ctl_ColorRadio)(f, "radKugiri_Comma").Checked = True
+            Ctl(Of Ctl_ColorRadio)(f, "radMoji_ShiftJIS").Checked = True
+            Ctl(Of Ctl_GcColorText)(f, "txtFilePath").Text = file
+            Assert.Contains("2件中2件を取込みました。", WithMessages(f, Sub() Invoke(f, "btnImport_Click", f, EventArgs.Empty), Sub(t) Application.DoEvents()))
+        End Using
+        Return SlipNumbers()
+    End Function
+
+    Private Function SlipNumbers() As List(Of Integer)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT DEN_NO FROM D11_URI_HD WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd ORDER BY DEN_YMD", ds, "D11",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Return ds.Tables("D11").Rows.Cast(Of DataRow).Select(Function(r) CInt(r("DEN_NO"))).ToList()
+    End Function
+
+    ''' <summary>インポートデータ削除（売上・取込日は今日）を伝票No PI_DenNo（空なら一括）で、確認に「はい」と答えて行う</summary>
+    Private Shared Function DeleteImported(ByVal PI_DenNo As String) As List(Of String)
+        Using f As New FRM_C22_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_ColorRadio)(f, "radDelete_Uri").Checked = True
+            Ctl(Of Ctl_GcColorText)(f, "txtDenNo").Text = PI_DenNo
+            Return WithMessages(f, Sub() Invoke(f, "btnDelete_Click", f, EventArgs.Empty), Sub(t) Application.DoEvents(), DialogResult.Yes)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Delete_ByImportDate_DeletesEverySlipOfTheImport()
+        Assert.Equal(2, ImportTwoSlips().Count)
+        Dim msgs As List(Of String) = DeleteImported("")
+        Assert.Contains("売上データの削除が完了しました。", msgs)
+        Assert.Empty(SlipNumbers())
+    End Sub
+
+    <Fact>
+    Public Sub Delete_BySlipNo_DeletesThatSlipOnly()
+        Dim nos As List(Of Integer) = ImportTwoSlips()
+        Dim msgs As List(Of String) = DeleteImported(CStr(nos(1)))
+        Assert.Contains("売上データの削除が完了しました。", msgs)
+        Assert.Equal(New Integer() {nos(0)}, SlipNumbers().ToArray())
+    End Sub
+
 End Class

@@ -136,9 +136,10 @@ Public MustInherit Class ProgramTestBase
 
     ''' <summary>
     ''' PI_Action を実行して PI_Wait（集めた文言を受け取り、画面の処理が終わるまでメッセージを回す）が戻るまで、
-    ''' 開いたメッセージボックスの文言を集めて閉じる
+    ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer を渡せば、閉じずにその答えで閉じる：確認に「はい」と答えるなど）
     ''' </summary>
-    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Wait As Action(Of List(Of String))) As List(Of String)
+    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Wait As Action(Of List(Of String)),
+                                           Optional ByVal PI_Answer As DialogResult = DialogResult.None) As List(Of String)
         Dim texts As New List(Of String)
         Dim handled As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
@@ -151,7 +152,12 @@ Public MustInherit Class ProgramTestBase
                         For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
                             If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
                         Next
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        If PI_Answer = DialogResult.None Then
+                            frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        Else
+                            Dim box As Form = frm
+                            frm.BeginInvoke(New Action(Sub() box.DialogResult = PI_Answer))
+                        End If
                     Next
                 End Sub
             t.Start()
