@@ -249,7 +249,10 @@ Public Module FK03Nyk
                 End If
 
             End If
+            ' The form hides instead of closing: Mono gives the forms ShowDialog disabled their input back only on a close
+            Dim wkEnabledForms As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(wkForm) wkForm.Enabled).ToList()
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            wkEnabledForms.ForEach(Sub(wkForm) wkForm.Enabled = True)
             If m_SansyoInfo.IsSelected Then
                 ' The caller receives the module's own list instance. Initialize creates a new
                 ' list on each call, so a list returned earlier is not cleared by a later call.

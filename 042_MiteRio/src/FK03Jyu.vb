@@ -303,7 +303,10 @@ Public Module FK03Jyu
             End If
             '参照フォーム表示
             With m_SansyoForm
+                ' The form hides instead of closing: Mono gives the forms ShowDialog disabled their input back only on a close
+                Dim wkEnabledForms As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(wkForm) wkForm.Enabled).ToList()
                 .ShowDialog(PI_OwnerForm)
+                wkEnabledForms.ForEach(Sub(wkForm) wkForm.Enabled = True)
             End With
 
             '正常処理後処理

@@ -71,7 +71,10 @@ Public Module FK03Mit
                     Exit Try
                 End If
             End If
+            ' The form hides instead of closing: Mono gives the forms ShowDialog disabled their input back only on a close
+            Dim wkEnabledForms As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(wkForm) wkForm.Enabled).ToList()
             m_SansyoForm.ShowDialog(CType(PI_OwnerForm, IWin32Window))
+            wkEnabledForms.ForEach(Sub(wkForm) wkForm.Enabled = True)
             '   MDIフォームの終了に伴い終了するケース
             If m_SansyoInfo.IsSelected Then
                 ' The caller receives the same list object as SelLst, not a copy.

@@ -121,6 +121,21 @@ Public Class FRM_COM01_001
     End Sub
 
     '**********************************************************************************
+    '*　処理概要／使用可否変更時処理
+    '*
+    '*　note
+    '* 　As on Windows, the window takes input as Enabled says. Mono's own toggle leaves the
+    '* 　window of a form it runs (Application.Run, ShowDialog) as it was when Load returned.
+    '**********************************************************************************
+    Protected Overrides Sub OnEnabledChanged(e As EventArgs)
+        MyBase.OnEnabledChanged(e)
+        Dim wkXplatUI As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        If wkXplatUI IsNot Nothing AndAlso Me.IsHandleCreated Then
+            wkXplatUI.GetMethod("EnableWindow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, New Object() {Me.Handle, Me.Enabled})
+        End If
+    End Sub
+
+    '**********************************************************************************
     '*　処理概要／キーイベント処理
     '**********************************************************************************
 

@@ -111,7 +111,10 @@ Public Module FK03JyuMei
                     Exit Try
                 End If
             End If
+            ' The form hides instead of closing: Mono gives the forms ShowDialog disabled their input back only on a close
+            Dim wkEnabledForms As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(wkForm) wkForm.Enabled).ToList()
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            wkEnabledForms.ForEach(Sub(wkForm) wkForm.Enabled = True)
 
             ' Returns 0 with the chosen line, or 100 when nothing was chosen; PO_SelData was
             ' already emptied above.

@@ -222,7 +222,10 @@ Public Module FK03Nsk
             End If
 
             '参照フォームを表示する
+            ' The form hides instead of closing: Mono gives the forms ShowDialog disabled their input back only on a close
+            Dim wkEnabledForms As List(Of Form) = Application.OpenForms.Cast(Of Form)().Where(Function(wkForm) wkForm.Enabled).ToList()
             m_SansyoForm.ShowDialog(PI_OwnerForm)
+            wkEnabledForms.ForEach(Sub(wkForm) wkForm.Enabled = True)
             If m_SansyoInfo.IsSelected Then
                 PO_SelLst = m_SansyoInfo.SelectedList
                 RV = 0
