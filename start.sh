@@ -18,6 +18,15 @@ bash stubs/smtp/start.sh >/dev/null 2>&1 || true
 # the stand-in Azure file share (stubs/azurefiles) that WebReport publishing writes to
 bash stubs/azurefiles/start.sh >/dev/null 2>&1 || true
 
+# what the desktop opens the program's files with (xdg-open: .xlsx, .txt, .pdf, .htm, web pages)
+need=()
+for p in xdg-utils gnumeric mousepad mupdf dillo; do
+    dpkg -s "$p" >/dev/null 2>&1 || need+=("$p")
+done
+if [ ${#need[@]} -gt 0 ]; then
+    apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null || true
+fi
+
 if [ -n "$1" ]; then
     EXE=bin/FkHb_$1.exe
 else
@@ -32,6 +41,9 @@ fi
 # code page (Shift_JIS) as the system encoding its text files are written in
 locale -a 2>/dev/null | grep -qix 'ja_JP.sjis' || localedef -f SHIFT_JIS -i ja_JP ja_JP.SJIS 2>/dev/null || true
 export MONO_IOMAP=all LANG=ja_JP.SJIS
+# started in its own folder, as on Windows (the menu's manuals are ..\Manual from there)
+cd bin
+EXE=${EXE#bin/}
 if [ -n "$DISPLAY" ]; then
     exec mono "$EXE" 0001 9999 T001 TERM1
 else

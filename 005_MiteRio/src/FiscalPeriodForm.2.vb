@@ -553,7 +553,7 @@ Partial Public Class FiscalPeriodForm
             Dim strRtn As String = ""
             FK01_FncToTopGamen(Handle, strRtn)
             ' Opens the saved workbook with the program Windows associates with .xlsx.
-            System.Diagnostics.Process.Start(strFNm)
+            COM08_OpenFile(strFNm)
 
         Catch ex As Exception
             Dim st As New StackTrace()

@@ -605,7 +605,7 @@ Partial Public Class FRM_M21_001
             clsXlsPkg.Save()
             ' Opens the file with its associated program, so it must come after Save. If this
             ' throws, the file is already saved but the function still returns -255.
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
             ' Setting Nothing here keeps the Finally block from disposing the DataSet a second
             ' time.
             dstDataSource.Dispose()

@@ -558,7 +558,7 @@ Partial Public Class frmSysMenu
         Try
             ' A relative path is resolved against the current working directory, not the program's
             ' folder.
-            Process.Start("..\Manual\G_mokuji(syokuhin).htm")
+            COM08_OpenFile("..\Manual\G_mokuji(syokuhin).htm")
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim Stack As StackFrame = st.GetFrame(0)
@@ -574,7 +574,7 @@ Partial Public Class frmSysMenu
     Private Sub ToolStripMenuItem_SousaManual_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem_SousaManual.Click
         Dim strMsg As String = ""
         Try
-            Process.Start("..\Manual\S_mokuji(syokuhin).htm")
+            COM08_OpenFile("..\Manual\S_mokuji(syokuhin).htm")
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim Stack As StackFrame = st.GetFrame(0)

@@ -477,7 +477,7 @@ Public Class FRM_M09_002
             ' Fitted after all rows so the widths reflect the data.
             exSheet.Cells.AutoFitColumns()
             exPackage.Save()
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             wkDs.Dispose()
             wkDs = Nothing

@@ -907,7 +907,7 @@ Public Class FRM_F03_001
 
             package.Save()
             ' Opens the saved file with whatever program is associated with .xlsx.
-            System.Diagnostics.Process.Start(strFullpath)
+            COM08_OpenFile(strFullpath)
         Catch ex As Exception
             Dim st = New StackTrace()
             Dim sf = st.GetFrame(0)

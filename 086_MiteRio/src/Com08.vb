@@ -671,11 +671,11 @@ Public Module Com08
 
     ''' <summary>
     ''' 保存したファイルを関連付けられたプログラムで開く。Mono の Process.Start はファイルそのものを
-    ''' 実行しようとするので、Unix では xdg-open に渡す。
+    ''' 実行しようとするので、Unix では xdg-open に渡す（パスの \ は / にして）。
     ''' </summary>
     Public Sub COM08_OpenFile(ByVal PI_FilePath As String)
         If Environment.OSVersion.Platform = PlatformID.Unix Then
-            System.Diagnostics.Process.Start("xdg-open", """" & PI_FilePath & """")
+            System.Diagnostics.Process.Start("xdg-open", """" & PI_FilePath.Replace("\"c, "/"c) & """")
         Else
             System.Diagnostics.Process.Start(PI_FilePath)
         End If

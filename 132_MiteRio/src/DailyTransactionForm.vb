@@ -1259,7 +1259,7 @@ Public Class DailyTransactionForm
             vbView.Dispose()
 
             ' Opens the saved workbook with the program registered for .xlsx files.
-            Process.Start(strSaveFileNm)
+            COM08_OpenFile(strSaveFileNm)
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)

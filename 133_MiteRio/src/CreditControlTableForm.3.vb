@@ -151,7 +151,7 @@ Partial Public Class CreditControlTableForm
             writeForm = Nothing
 
             'Excel変換が完了したら、出力したファイルを開く
-            Process.Start(strXlsOutFullPath)
+            COM08_OpenFile(strXlsOutFullPath)
         Catch ex As Exception
             ' Frame 1 is this method's caller, so the message reports where the export was started
             ' from.

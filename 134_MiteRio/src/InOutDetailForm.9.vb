@@ -707,7 +707,7 @@ Partial Public Class InOutDetailForm
             Pac.Save()
 
             ' Opens the saved workbook with the application associated with the file type.
-            Call System.Diagnostics.Process.Start(PI_FileNm)
+            Call COM08_OpenFile(PI_FileNm)
 
             Export_ExcelDirect = 0
 

@@ -2017,7 +2017,7 @@ Public Class FRM_M32_002
             '保存
             objEP.Save()
             ' The saved file opens in whatever application is associated with its extension.
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             oDtSet.Dispose()
             oDtSet = Nothing

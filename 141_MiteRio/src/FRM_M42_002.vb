@@ -1528,11 +1528,11 @@ Public Class FRM_M42_002
             Next
 
 
-            ' AutoFit runs once all rows are in. Save writes the file, then Process.Start opens it
+            ' AutoFit runs once all rows are in. Save writes the file, then COM08_OpenFile opens it
             ' with the program registered for .xlsx.
             xlWorksheet.Cells.AutoFitColumns()
             xlPackage.Save()
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
             ds.Dispose()
             ds = Nothing
             retc = 0

@@ -1685,7 +1685,7 @@ Public Class ProductPrintSettingsForm
             excelPkg.Save()
             ' Opens the saved file with the program associated with its extension. This is the
             ' only sign of success, as btnExcel_Click shows no message on this path.
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             dstList.Dispose()
             dstList = Nothing

@@ -509,7 +509,7 @@ Public Class FRM_M63_002
                 .Save()
             End With
             'エクセル起動
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
             myDs.Dispose()                  '後始末
             myDs = Nothing
             wkResult = 0

@@ -622,7 +622,7 @@ Public Class FRM_M64_002
 
             ' Opens the saved file through its shell association, which is why Load requires Excel
             ' to be registered.
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             dsData.Dispose()
             dsData = Nothing
