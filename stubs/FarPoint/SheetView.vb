@@ -769,9 +769,17 @@ Namespace FarPoint.Win.Spread
             Cells(row, column).Value = value
         End Sub
 
-        ''' <summary>Names the data field a column shows when the sheet is bound.</summary>
+        ''' <summary>Names the data field a column shows; on a bound sheet the column shows it at once.</summary>
         Public Sub BindDataColumn(column As Integer, dataField As String)
             mColAxis.Get(column).DataField = dataField
+            Dim idx = If(mBoundTable Is Nothing, -1, mBoundTable.Columns.IndexOf(dataField))
+            If idx < 0 Then Return
+            For r = 0 To mBoundRows.Count - 1
+                If mBoundRows(r) Is Nothing OrElse mBoundRows(r).RowState = DataRowState.Deleted Then Continue For
+                Dim o = mBoundRows(r)(idx)
+                mData.Get(r, column).Value = If(o Is DBNull.Value, Nothing, o)
+            Next
+            OnChanged()
         End Sub
 
         Public Property DataAutoSizeColumns As Boolean = True
