@@ -82,4 +82,19 @@ Public Class D81Tests
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
     End Sub
 
+    ''' <summary>
+    ''' 支払先コードのダブルクリックで M42 を待たずに開いたあと：待ち（Sleep して C14_ACTIVE_PG を読む）が
+    ''' M42 の登録を見つけ、メッセージなしで画面が使えるようになる
+    ''' </summary>
+    <Fact>
+    Public Sub KickMstNoWait_WaitsForStartedProgram_ThenEnablesForm()
+        Using f As New FRM_D81_001()
+            f.Show()
+            Application.DoEvents()
+            Dim msgs As List(Of String) = KickNoWait(f, "M42")
+            Assert.Empty(msgs)
+            Assert.True(f.Enabled)
+        End Using
+    End Sub
+
 End Class

@@ -72,4 +72,24 @@ Public Class M32Tests
         Assert.Equal(0, CInt(r("CNTER")))
     End Sub
 
+    ''' <summary>
+    ''' 出力（FRM_M32_002）を開くと Excel のクラス（stubs/Excel の Excel.Application）が見つかり、メッセージなしで
+    ''' Excel のタブと Excel 出力ボタンが使える
+    ''' </summary>
+    <Fact>
+    Public Sub OutputDialog_FindsExcel()
+        Using f As New FRM_M32_002()
+            Dim msgs As List(Of String) = WithMessages(f, Sub() f.Show(),
+                Sub(texts)
+                    For i As Integer = 1 To 20
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Next
+                End Sub)
+            Assert.Empty(msgs)
+            Assert.True(Ctl(Of Button)(f, "btnExcel").Enabled)
+            Assert.Equal(2, Ctl(Of TabControl)(f, "TabControl1").TabPages.Count)
+        End Using
+    End Sub
+
 End Class

@@ -161,4 +161,35 @@ Public MustInherit Class ProgramTestBase
         Return texts
     End Function
 
+    ''' <summary>
+    ''' スリップ画面がマスタを待たずに開いたあと（KickMstExe_NoWait が画面をロックして bgwKick_NoWait を始めたところ）と同じにして、
+    ''' 開いたプログラム PI_PgId がこの端末の C14_ACTIVE_PG に窓を登録した状態で待ちを走らせ、画面が使えるようになるまでの
+    ''' メッセージボックスの文言を返す（10 秒で打ち切り）
+    ''' </summary>
+    Protected Shared Function KickNoWait(ByVal PI_Form As Form, ByVal PI_PgId As String) As List(Of String)
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO C14_ACTIVE_PG (HWND, PG_ID, TANID, KAISYA_CD) VALUES (1, @pg, @tan, @kai)", 0,
+            New Data.SqlClient.SqlParameter("@pg", PI_PgId), New Data.SqlClient.SqlParameter("@tan", FK01.gstrTanmatu),
+            New Data.SqlClient.SqlParameter("@kai", FK01.gstrKaiCd))))
+        Dim fi As FieldInfo = PI_Form.GetType().GetField("m_BgKick_NoWait", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Dim kick As ValueType = CType(fi.GetValue(PI_Form), ValueType)   '箱のまま書き換える（Object の変数は写しになる）
+        Dim taskType As FieldInfo = kick.GetType().GetField("TaskType")
+        taskType.SetValue(kick, [Enum].Parse(taskType.FieldType, "Mst_NoWait"))
+        kick.GetType().GetField("TargetPgId").SetValue(kick, PI_PgId)
+        fi.SetValue(PI_Form, kick)
+        Dim bw = CType(PI_Form.GetType().GetProperty("bgwKick_NoWait", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Form), BackgroundWorker)
+        Return WithMessages(PI_Form,
+            Sub()
+                PI_Form.Enabled = False
+                bw.RunWorkerAsync()
+            End Sub,
+            Sub(texts)
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Do
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop While (bw.IsBusy OrElse Not PI_Form.Enabled) AndAlso sw.Elapsed.TotalSeconds < 10
+                Application.DoEvents()
+            End Sub)
+    End Function
+
 End Class
