@@ -161,6 +161,61 @@ ProcEnd:
             End If
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Waits until the started master program has registered its window in C14_ACTIVE_PG
+    ''' (polled every 100 ms, at most 501 times). The result is 0 then, or after the last poll;
+    ''' -255 with m_BgKick_NoWait.ErrMsg set when the table can't be read.
+    ''' </summary>
+    Private Sub bgwKick_NoWait_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwKick_NoWait.DoWork
+        Dim intRetryCnt As Integer = 0
+
+        e.Result = -255
+        m_BgKick_NoWait.ErrMsg = ""
+        Try
+            Do
+                Sleep(100)
+                Select Case ReadPgHandle(m_BgKick_NoWait.TargetPgId, m_BgKick_NoWait.ErrMsg)
+                    Case 0
+                        Exit Do
+                    Case 15
+                        intRetryCnt += 1
+                        If intRetryCnt > 500 Then Exit Do
+                    Case Else
+                        Exit Sub
+                End Select
+            Loop
+            e.Result = 0
+        Catch ex As Exception
+            With New System.Diagnostics.StackTrace().GetFrame(0)
+                m_BgKick_NoWait.ErrMsg = ex.Message & vbNewLine & vbNewLine _
+                                    & .GetMethod.ReflectedType.ToString & vbNewLine _
+                                    & .GetMethod.Name
+            End With
+        End Try
+    End Sub
+
+    Private Sub bgwKick_NoWait_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwKick_NoWait.ProgressChanged
+    End Sub
+
+    ''' <summary>
+    ''' Unlocks the form that KickMstExe_NoWait locked, and shows what went wrong in the wait.
+    ''' </summary>
+    Private Sub bgwKick_NoWait_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwKick_NoWait.RunWorkerCompleted
+        Dim strMsg As String = ""
+
+        If e.Error IsNot Nothing OrElse CInt(e.Result) <> 0 Then
+            strMsg = m_BgKick_NoWait.ErrMsg
+            If strMsg = "" Then strMsg = "バックグラウンド処理でエラーが発生しました。"
+        End If
+        If m_BgKick_NoWait.TaskType = bgKickType.Mst_NoWait Then
+            '画面をアンロック
+            Me.Enabled = True
+        End If
+        If strMsg <> "" Then
+            MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
 #End Region
 
 #Region "起動PGテーブル読込"

@@ -81,4 +81,19 @@ Public Class D71Tests
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
     End Sub
 
+    ''' <summary>
+    ''' 請求先コードのダブルクリックで M32 を待たずに開いたあと：待ち（bgwKick_NoWait）が M32 の登録を見つけ、
+    ''' メッセージなしで入金入力がまた入力を受ける
+    ''' </summary>
+    <Fact>
+    Public Sub KickMstNoWait_EnablesFormAgain()
+        Using f As New DepositEntryForm()
+            f.Show()
+            Application.DoEvents()
+            Dim msgs As List(Of String) = KickNoWait(f, "M32")
+            Assert.Empty(msgs)
+            Assert.True(f.Enabled)
+        End Using
+    End Sub
+
 End Class
