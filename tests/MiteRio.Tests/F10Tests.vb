@@ -21,6 +21,11 @@ Public Class F10Tests
 
     Protected Overrides Sub Cleanup()
         FK01.gstrSetlYmd = m_setl
+        '原価再計算の実行履歴（運用設定に残る）を消す
+        FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'F10' AND UNYO_KEY LIKE '月次処理履歴%'", 0)
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = '0001' AND TANID LIKE 'ZT%'", 0)
+        Next
     End Sub
 
     <Fact>
@@ -35,5 +40,27 @@ Public Class F10Tests
         Dim main As Type = GetType(FRM_F10_001).Assembly.GetType("MiteRio.MDL_Main")
         Assert.Equal("20261101", CStr(main.GetField("g_strKikanFrom").GetValue(Nothing)))
         Assert.Equal("20261130", CStr(main.GetField("g_strKikanTo").GetValue(Nothing)))
+    End Sub
+    ''' <summary>原価再計算：在庫開始月を指定して更新（F5）。月別総平均単価を在庫単価テーブル（M65_HIN_ZAIKO_TNK、列の位置で入れる）に書いて、エラーなく終わること（表示が要る：xvfb-run）</summary>
+    <Fact>
+    Public Sub F5_RecalcGenka_StockStartMonth_WritesStockCostTable()
+        Dim msgs As List(Of String)
+        Dim err As String = ""
+        'FK01_Initialize と同じく運用設定と当期の決算年月日を読む
+        Assert.Equal(0, FK01.FK01_GetUnyoInfoComm(err))
+        Dim setl As String = ""
+        Assert.Equal(0, FK01.FK01_CalcKessanYmd("20261215", setl))
+        FK01.gstrSetlYmd = setl
+        Using f As New FRM_F10_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtYM").Text = "202604"
+            Ctl(Of CheckBox)(f, "chkRecalcGenka").Checked = True
+            Ctl(Of CheckBox)(f, "chkInpYmdUpdate").Checked = False
+            Ctl(Of CheckBox)(f, "chkKeijoCheck").Checked = False
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(t) Application.DoEvents())
+        End Using
+        Assert.DoesNotContain(msgs, Function(m) m IsNot Nothing AndAlso m.Contains("失敗"))
+        Assert.Contains("原価を再計算しました", msgs)
     End Sub
 End Class

@@ -24,8 +24,10 @@ Public Class F70Tests
         For Each tbl As String In s_Tables
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TOKSK_CD IN ('ZC70A', 'ZC70B')", 0, New SqlParameter("@kai", C_KAI))
         Next
-        For Each tbl As String In New String() {"MR32_TOKSK_LOG", "C33_KOUSIN", "C16_OPERATION_LOG", "C14_ACTIVE_PG"}
-            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND " & If(tbl = "MR32_TOKSK_LOG", "TOKSK_CD IN ('ZC70A', 'ZC70B')", If(tbl = "C33_KOUSIN", "PG_ID = 'F70'", "TANID LIKE 'ZT%'")), 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM MR32_TOKSK_LOG WHERE KAISYA_CD = @kai AND TOKSK_CD IN ('ZC70A', 'ZC70B')", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'F70' AND UNYO_VAL LIKE '%ZC70A%'", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
     End Sub
 
