@@ -198,11 +198,11 @@ GetData_Err:
         If Not m_Joken.SoukoCd.Trim = "" Then
             strSQL.AppendLine(" B.SOUKO_CD = '" & ToSqlText(m_Joken.SoukoCd.Trim) & "' AND ")
         End If
-        If Not m_Joken.HinCdTo.Trim = "" Then
-            strSQL.AppendLine(" B.HIN_CD >= '" & ToSqlText(m_Joken.HinCdTo.Trim) & "' AND ")
-        End If
         If Not m_Joken.HinCdFr.Trim = "" Then
-            strSQL.AppendLine(" B.HIN_CD <= '" & ToSqlText(m_Joken.HinCdFr.Trim) & "' AND ")
+            strSQL.AppendLine(" B.HIN_CD >= '" & ToSqlText(m_Joken.HinCdFr.Trim) & "' AND ")
+        End If
+        If Not m_Joken.HinCdTo.Trim = "" Then
+            strSQL.AppendLine(" B.HIN_CD <= '" & ToSqlText(m_Joken.HinCdTo.Trim) & "' AND ")
         End If
         '配賦済と未配賦済の両方が選択されているか、片方のみが選択されているか判断
         If m_Joken.chkHaifu_Sumi = True And m_Joken.chkHaifu_Mi = True Then
