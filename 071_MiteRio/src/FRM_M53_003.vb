@@ -428,7 +428,7 @@ Public Class FRM_M53_003
 
             If radBoth.Checked Then
                 '項目数チェック
-                If UBound(PI_OneLine) < 8 Then
+                If UBound(PI_OneLine) < 7 Then
                     PO_ErrMsg = "ファイルの項目数が足りません"
                     Exit Try
                 End If
@@ -548,7 +548,7 @@ Public Class FRM_M53_003
 
             Else
                 '項目数チェック
-                If UBound(PI_OneLine) < 5 Then
+                If UBound(PI_OneLine) < 4 Then
                     PO_ErrMsg = "ファイルの項目数が足りません"
                     Exit Try
                 End If
