@@ -637,7 +637,7 @@ Public Class PrintOutputSettingsForm
 
                 ListDat.Initialize()
                 ListDat.JpnColNm = "運送会社略名"
-                ListDat.SqlColNm = "UNSOU_RM"
+                ListDat.SqlColNm = "UNSOU_NM"
                 ListDat.XlsDataType = MstDef.defMstListExcelFormat.xlText
                 ListDat.checked = False
                 .Add(ListDat)
