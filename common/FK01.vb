@@ -701,17 +701,19 @@ Public Module FK01
         End Try
     End Sub
 
-    ''' <summary>運用情報を書く（あれば更新、無ければ追加）</summary>
+    ''' <summary>運用情報を書く（あれば更新、無ければ追加）。備考1～3は呼び出し側が渡す順（F10 の履歴は担当者・年月、F70 は日時と担当者・名称）、
+    ''' PI_KaisyaCd は書く会社（空ならログイン中の会社、093 の会社追加は新しい会社）</summary>
     ''' <returns>0=正常、-255=異常</returns>
     Public Function FK01_WriteUnyoInfo(ByVal PI_PgId As String, ByVal PI_TanCd As String, ByVal PI_Key As String,
                                        ByVal PI_Val As String, ByRef PO_ErrMsg As String,
                                        Optional ByVal PI_HenkoOk As Boolean = True, Optional ByVal PI_HyojiOk As Boolean = True,
-                                       Optional ByVal PI_KeyNm As String = "", Optional ByVal PI_Bikou1 As String = "",
-                                       Optional ByVal PI_Bikou2 As String = "", Optional ByVal PI_Bikou3 As String = "") As Integer
+                                       Optional ByVal PI_Bikou1 As String = "", Optional ByVal PI_Bikou2 As String = "",
+                                       Optional ByVal PI_Bikou3 As String = "", Optional ByVal PI_KaisyaCd As String = "",
+                                       Optional ByVal PI_KeyNm As String = "") As Integer
         PO_ErrMsg = ""
         Try
             Dim cnt As Integer = 0
-            Dim prms() As Object = {gstrKaiCd, If(PI_PgId, ""), If(PI_TanCd, ""), If(PI_Key, ""), If(PI_Val, ""),
+            Dim prms() As Object = {If(String.IsNullOrEmpty(PI_KaisyaCd), gstrKaiCd, PI_KaisyaCd), If(PI_PgId, ""), If(PI_TanCd, ""), If(PI_Key, ""), If(PI_Val, ""),
                                     If(PI_KeyNm, ""), If(PI_Bikou1, ""), If(PI_Bikou2, ""), If(PI_Bikou3, ""),
                                     If(PI_HenkoOk, "1", "0"), If(PI_HyojiOk, "1", "0"), gstrInpMan}
             Dim ret As Com01Def.Com01Err = DbRun(
@@ -741,7 +743,7 @@ Public Module FK01
     ''' <summary>運用情報を1件書く（構造体で渡す）</summary>
     Public Function FK01_WriteUnyoInfo(ByVal PI_Unyo As gtypUnyoInfo, ByRef PO_ErrMsg As String) As Integer
         Return FK01_WriteUnyoInfo(PI_Unyo.PGID, PI_Unyo.TAN_CD, PI_Unyo.UNYO_KEY, PI_Unyo.UNYO_VAL, PO_ErrMsg,
-                                  PI_Unyo.HENKO_OK, PI_Unyo.HYOJI_OK, PI_Unyo.KEY_NM, PI_Unyo.BIKOU_1, PI_Unyo.BIKOU_2, PI_Unyo.BIKOU_3)
+                                  PI_Unyo.HENKO_OK, PI_Unyo.HYOJI_OK, PI_Unyo.BIKOU_1, PI_Unyo.BIKOU_2, PI_Unyo.BIKOU_3, "", PI_Unyo.KEY_NM)
     End Function
 
     ''' <summary>会社共通の運用情報（PG_ID・TAN_CD が空）を gunyXXX・gKeta・書式・名称に読み込む</summary>

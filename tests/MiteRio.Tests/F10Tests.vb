@@ -41,7 +41,7 @@ Public Class F10Tests
         Assert.Equal("20261101", CStr(main.GetField("g_strKikanFrom").GetValue(Nothing)))
         Assert.Equal("20261130", CStr(main.GetField("g_strKikanTo").GetValue(Nothing)))
     End Sub
-    ''' <summary>原価再計算：在庫開始月を指定して更新（F5）。月別総平均単価を在庫単価テーブル（M65_HIN_ZAIKO_TNK、列の位置で入れる）に書いて、エラーなく終わること（表示が要る：xvfb-run）</summary>
+    ''' <summary>原価再計算：在庫開始月を指定して更新（F5）。月別総平均単価を在庫単価テーブル（M65_HIN_ZAIKO_TNK、列の位置で入れる）に書いて、エラーなく終わり、実行履歴にその年月・担当者・内容が出ること（表示が要る：xvfb-run）</summary>
     <Fact>
     Public Sub F5_RecalcGenka_StockStartMonth_WritesStockCostTable()
         Dim msgs As List(Of String)
@@ -62,5 +62,20 @@ Public Class F10Tests
         End Using
         Assert.DoesNotContain(msgs, Function(m) m IsNot Nothing AndAlso m.Contains("失敗"))
         Assert.Contains("原価を再計算しました", msgs)
+
+        '実行履歴（F10 の画面が開く ProcessHistoryForm）：この実行の年月・担当者・内容
+        Dim cells As New List(Of String)
+        Using h As New ProcessHistoryForm()
+            msgs = WithMessages(h, Sub() h.Show(), Sub(t) Application.DoEvents())
+            Dim sh As FarPoint.Win.Spread.SheetView = Ctl(Of FarPoint.Win.Spread.FpSpread)(h, "SpreadGrid").ActiveSheet
+            Assert.Equal(1, sh.RowCount)
+            For c As Integer = 0 To sh.ColumnCount - 1
+                cells.Add(sh.Cells(0, c).Text)
+            Next
+        End Using
+        Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m)))
+        Assert.Contains("2026年04月", cells)
+        Assert.Contains(cells, Function(c) c.StartsWith("9999:"))
+        Assert.Contains("原価再計算", cells)
     End Sub
 End Class
