@@ -153,9 +153,9 @@ Partial Public Class FRM_F92_001
                         cNewRow("UserMail") = cWRRows(0).Item("UserMail")
                         cNewRow("TokskRm") = cWRRows(0).Item("TOKSK_RM_WR")
                         cNewRow("UserName") = cWRRows(0).Item("UserName")
-                        ' This keeps the first 19 characters and drops the fractional seconds. The
-                        ' stored value must therefore be at least 19 characters long.
-                        cNewRow("WrTrkYmd") = CStr(cWRRows(0).Item("TRK_YMD_WR")).Substring(0, 19)   'mili秒を丸める
+                        ' yyyy/MM/dd HH:mm:ss without the fractional seconds, whatever the hour (the
+                        ' culture's text of a time before 10:00 has a one-digit hour), as the period test below compares it.
+                        cNewRow("WrTrkYmd") = CDate(cWRRows(0).Item("TRK_YMD_WR")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)   'mili秒を丸める
                     End If
 
                 Else
