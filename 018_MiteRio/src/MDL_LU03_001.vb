@@ -872,10 +872,10 @@ ExitPath:
             If Trim(.MitNoFr) <> "" Then
                 ' The quotation number range uses Trim, so a value of only spaces is ignored here.
                 ' The other text filters below test for an exactly empty value.
-                l_sbSQL.AppendLine("H.MIT_NO >= '" & Com06_ForSql(.MitNoFr) & "' AND ")
+                l_sbSQL.AppendLine("H.MIT_NO >= '" & Com06_ForSql(Trim(.MitNoFr).PadLeft(9)) & "' AND ")
             End If
             If Trim(.MitNoTo) <> "" Then
-                l_sbSQL.AppendLine("H.MIT_NO <= '" & Com06_ForSql(.MitNoTo) & "' AND ")
+                l_sbSQL.AppendLine("H.MIT_NO <= '" & Com06_ForSql(Trim(.MitNoTo).PadLeft(9)) & "' AND ")
             End If
 
             '事業所部課担当者

@@ -256,10 +256,10 @@ Module MDL_DL01_001
             End If
             '見積No
             If wJoken.MitNoFr.Trim() <> "" Then
-                m_JokenSql.AppendLine(" H.MIT_NO >= '" & SqlEscape(wJoken.MitNoFr) & "' AND ")
+                m_JokenSql.AppendLine(" H.MIT_NO >= '" & SqlEscape(Trim(wJoken.MitNoFr).PadLeft(9)) & "' AND ")
             End If
             If wJoken.MitNoTo.Trim() <> "" Then
-                m_JokenSql.AppendLine(" H.MIT_NO <= '" & SqlEscape(wJoken.MitNoTo) & "' AND ")
+                m_JokenSql.AppendLine(" H.MIT_NO <= '" & SqlEscape(Trim(wJoken.MitNoTo).PadLeft(9)) & "' AND ")
             End If
             '伝票発行日
             If wJoken.DenYmdFr <> "" Then

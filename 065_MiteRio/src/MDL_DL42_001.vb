@@ -149,12 +149,12 @@ Module MDL_DL42_001
             If .JyuNoFr.Trim() <> "" Then
                 ' JYU_NO is compared as text, so the order is by character and not by number. For
                 ' example "10" sorts before "9" here.
-                m_JokenSql.AppendLine(" H.JYU_NO >= '" & Com06.Com06_ForSql(.JyuNoFr, False) & "' AND ")
+                m_JokenSql.AppendLine(" H.JYU_NO >= '" & Com06.Com06_ForSql(Trim(.JyuNoFr).PadLeft(9), False) & "' AND ")
             End If
 
             '代表受注№
             If .JyuNoTo.Trim() <> "" Then
-                m_JokenSql.AppendLine(" H.JYU_NO <= '" & Com06.Com06_ForSql(.JyuNoTo, False) & "' AND ")
+                m_JokenSql.AppendLine(" H.JYU_NO <= '" & Com06.Com06_ForSql(Trim(.JyuNoTo).PadLeft(9), False) & "' AND ")
             End If
 
             '受注年月日

@@ -649,12 +649,12 @@ Module MDL_LU51_001
             If .JyuNoFr.Trim <> "" Then
                 ' Only the order-number bounds are trimmed before the empty test. A blank-only
                 ' value in any other field still adds a condition.
-                m_JokenSql.AppendLine(" B.JYU_NO >= '" & Com06_ForSql(.JyuNoFr, False) & "' AND ")
+                m_JokenSql.AppendLine(" B.JYU_NO >= '" & Com06_ForSql(Trim(.JyuNoFr).PadLeft(9), False) & "' AND ")
             End If
 
             '条件2'受注No(至)
             If .JyuNoTo.Trim <> "" Then
-                m_JokenSql.AppendLine(" B.JYU_NO <= '" & Com06_ForSql(.JyuNoTo, False) & "' AND ")
+                m_JokenSql.AppendLine(" B.JYU_NO <= '" & Com06_ForSql(Trim(.JyuNoTo).PadLeft(9), False) & "' AND ")
             End If
 
             '条件3'受注日(自)
@@ -847,11 +847,11 @@ Module MDL_LU51_001
 
                     '条件1'受注No(自)
                     If .JyuNoFr.Trim <> "" Then
-                        sbSql.AppendLine(" H.JYU_NO >= '" & Com06_ForSql(.JyuNoFr, False) & "' AND ")
+                        sbSql.AppendLine(" H.JYU_NO >= '" & Com06_ForSql(Trim(.JyuNoFr).PadLeft(9), False) & "' AND ")
                     End If
                     '条件2'受注No(至)
                     If .JyuNoTo.Trim <> "" Then
-                        sbSql.AppendLine(" H.JYU_NO <= '" & Com06_ForSql(.JyuNoTo, False) & "' AND ")
+                        sbSql.AppendLine(" H.JYU_NO <= '" & Com06_ForSql(Trim(.JyuNoTo).PadLeft(9), False) & "' AND ")
                     End If
                     sbSql.AppendLine(" H.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -1011,10 +1011,10 @@ Module MDL_LU51_001
             sbSql.AppendLine(" WHERE ")
 
             If m_Joken.JyuNoFr.Trim <> "" Then
-                sbSql.AppendLine(" SYUKKA.JYU_NO >= '" & Com06_ForSql(m_Joken.JyuNoFr, False) & "' AND ")
+                sbSql.AppendLine(" SYUKKA.JYU_NO >= '" & Com06_ForSql(Trim(m_Joken.JyuNoFr).PadLeft(9), False) & "' AND ")
             End If
             If m_Joken.JyuNoTo.Trim <> "" Then
-                sbSql.AppendLine(" SYUKKA.JYU_NO <= '" & Com06_ForSql(m_Joken.JyuNoTo, False) & "' AND ")
+                sbSql.AppendLine(" SYUKKA.JYU_NO <= '" & Com06_ForSql(Trim(m_Joken.JyuNoTo).PadLeft(9), False) & "' AND ")
             End If
             sbSql.AppendLine(" SYUKKA.KAISYA_CD = '" & gstrKaiCd & "' ")
             sbSql.AppendLine(" GROUP BY SYUKKA.JDATA_NO ")
@@ -1076,10 +1076,10 @@ Module MDL_LU51_001
             sbSql.AppendLine(" WHERE ")
 
             If m_Joken.JyuNoFr.Trim <> "" Then
-                sbSql.AppendLine(" SYUKKA.JYU_NO >= '" & Com06_ForSql(m_Joken.JyuNoFr, False) & "' AND ")
+                sbSql.AppendLine(" SYUKKA.JYU_NO >= '" & Com06_ForSql(Trim(m_Joken.JyuNoFr).PadLeft(9), False) & "' AND ")
             End If
             If m_Joken.JyuNoTo.Trim <> "" Then
-                sbSql.AppendLine(" SYUKKA.JYU_NO <= '" & Com06_ForSql(m_Joken.JyuNoTo, False) & "' AND ")
+                sbSql.AppendLine(" SYUKKA.JYU_NO <= '" & Com06_ForSql(Trim(m_Joken.JyuNoTo).PadLeft(9), False) & "' AND ")
             End If
             ' Only lines with SYUKKA_FL 1 get a date; other lines are not updated.
             sbSql.AppendLine(" JYU_B.SYUKKA_FL = 1 AND  ")

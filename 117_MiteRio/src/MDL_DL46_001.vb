@@ -272,11 +272,11 @@ Module MDL_DL46_001
 			
 			'発注№
 			If .HtuNoFr.Trim <> "" Then
-				m_JokenSql.AppendLine(" H.HTU_NO >= '" & Com06_ForSql(.HtuNoFr, False) & "' AND ")
+				m_JokenSql.AppendLine(" H.HTU_NO >= '" & Com06_ForSql(Trim(.HtuNoFr).PadLeft(9), False) & "' AND ")
 			End If
 			
 			If .HtuNoTo.Trim <> "" Then
-				m_JokenSql.AppendLine(" H.HTU_NO <= '" & Com06_ForSql(.HtuNoTo, False) & "' AND ")
+				m_JokenSql.AppendLine(" H.HTU_NO <= '" & Com06_ForSql(Trim(.HtuNoTo).PadLeft(9), False) & "' AND ")
 			End If
 			
 			If .HtuYmdFr <> "" Then
@@ -289,11 +289,11 @@ Module MDL_DL46_001
 			
 			'受注№
 			If .JyuNoFr.Trim <> "" Then
-				m_JokenSql.AppendLine(" H.JYU_NO >= '" & Com06_ForSql(.JyuNoFr, False) & "' AND ")
+				m_JokenSql.AppendLine(" H.JYU_NO >= '" & Com06_ForSql(Trim(.JyuNoFr).PadLeft(9), False) & "' AND ")
 			End If
 			
 			If .JyuNoTo.Trim <> "" Then
-				m_JokenSql.AppendLine(" H.JYU_NO <= '" & Com06_ForSql(.JyuNoTo, False) & "' AND ")
+				m_JokenSql.AppendLine(" H.JYU_NO <= '" & Com06_ForSql(Trim(.JyuNoTo).PadLeft(9), False) & "' AND ")
 			End If
 			
 			'仕入先

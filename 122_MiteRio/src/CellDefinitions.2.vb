@@ -40,10 +40,10 @@ Partial Module CellDefinitions
             ' value there adds no condition. The other fields add a clause for any non-empty
             ' text.
             If Trim(.HtuNoFr) <> "" Then
-                strSQL.AppendLine(" H.HTU_NO >= '" & Com06.Com06_ForSql(.HtuNoFr, False) & "' AND ")
+                strSQL.AppendLine(" H.HTU_NO >= '" & Com06.Com06_ForSql(Trim(.HtuNoFr).PadLeft(9), False) & "' AND ")
             End If
             If Trim(.HtuNoTo) <> "" Then
-                strSQL.AppendLine(" H.HTU_NO <= '" & Com06.Com06_ForSql(.HtuNoTo, False) & "' AND ")
+                strSQL.AppendLine(" H.HTU_NO <= '" & Com06.Com06_ForSql(Trim(.HtuNoTo).PadLeft(9), False) & "' AND ")
             End If
             If .JigyouCd <> "" Then
                 strSQL.AppendLine(" H.JIGYOU_CD = '" & Com06.Com06_ForSql(.JigyouCd, False) & "' AND ")
@@ -141,10 +141,10 @@ Partial Module CellDefinitions
                 strSQL.AppendLine(" B.SOUKO_CD = '" & Com06.Com06_ForSql(.SoukoCd, False) & "' AND ")
             End If
             If Trim(.JyuNoFr) <> "" Then
-                strSQL.AppendLine(" B.JYU_NO >= '" & Com06.Com06_ForSql(.JyuNoFr, False) & "' AND ")
+                strSQL.AppendLine(" B.JYU_NO >= '" & Com06.Com06_ForSql(Trim(.JyuNoFr).PadLeft(9), False) & "' AND ")
             End If
             If Trim(.JyuNoTo) <> "" Then
-                strSQL.AppendLine(" B.JYU_NO <= '" & Com06.Com06_ForSql(.JyuNoTo, False) & "' AND ")
+                strSQL.AppendLine(" B.JYU_NO <= '" & Com06.Com06_ForSql(Trim(.JyuNoTo).PadLeft(9), False) & "' AND ")
             End If
             '20190402加筆--------------------------------start
             If Trim(.PrdNoFr) <> "" Then

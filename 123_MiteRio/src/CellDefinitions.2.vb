@@ -174,12 +174,12 @@ Partial Module CellDefinitions
             If .SoukoCd <> "" Then sb.AppendLine("B.SOUKO_CD = '" & .SoukoCd & "' AND ")
 
             '発注No
-            If Trim(.HtuNoFr) <> "" Then sb.AppendLine("B.HTU_NO >= '" & Com06_ForSql(.HtuNoFr, False) & "' AND ")
-            If Trim(.HtuNoTo) <> "" Then sb.AppendLine("B.HTU_NO <= '" & Com06_ForSql(.HtuNoTo, False) & "' AND ")
+            If Trim(.HtuNoFr) <> "" Then sb.AppendLine("B.HTU_NO >= '" & Com06_ForSql(Trim(.HtuNoFr).PadLeft(9), False) & "' AND ")
+            If Trim(.HtuNoTo) <> "" Then sb.AppendLine("B.HTU_NO <= '" & Com06_ForSql(Trim(.HtuNoTo).PadLeft(9), False) & "' AND ")
 
             '受注No
-            If Trim(.JyuNoFr) <> "" Then sb.AppendLine("B.JYU_NO >= '" & Com06_ForSql(.JyuNoFr, False) & "' AND ")
-            If Trim(.JyuNoTo) <> "" Then sb.AppendLine("B.JYU_NO <= '" & Com06_ForSql(.JyuNoTo, False) & "' AND ")
+            If Trim(.JyuNoFr) <> "" Then sb.AppendLine("B.JYU_NO >= '" & Com06_ForSql(Trim(.JyuNoFr).PadLeft(9), False) & "' AND ")
+            If Trim(.JyuNoTo) <> "" Then sb.AppendLine("B.JYU_NO <= '" & Com06_ForSql(Trim(.JyuNoTo).PadLeft(9), False) & "' AND ")
 
             '品番
             If .HinCdFr <> "" Then sb.AppendLine("B.HIN_CD >= '" & .HinCdFr & "' AND ")

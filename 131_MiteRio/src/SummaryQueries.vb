@@ -1356,13 +1356,13 @@ Module SummaryQueries
         If PI_Joken.HinCdTo <> "" Then strSql.AppendLine("B.HIN_CD <= '" & Com06_ForSql(PI_Joken.HinCdTo, False) & "' AND ")
 
         ' 注文番号範囲
-        If Trim(PI_Joken.JyuNoFr) <> "" Then strSql.AppendLine(" B.JYU_NO >= '" & Com06_ForSql(PI_Joken.JyuNoFr, False) & "' AND ")
-        If Trim(PI_Joken.JyuNoTo) <> "" Then strSql.AppendLine(" B.JYU_NO <= '" & Com06_ForSql(PI_Joken.JyuNoTo, False) & "' AND ")
+        If Trim(PI_Joken.JyuNoFr) <> "" Then strSql.AppendLine(" B.JYU_NO >= '" & Com06_ForSql(Trim(PI_Joken.JyuNoFr).PadLeft(9), False) & "' AND ")
+        If Trim(PI_Joken.JyuNoTo) <> "" Then strSql.AppendLine(" B.JYU_NO <= '" & Com06_ForSql(Trim(PI_Joken.JyuNoTo).PadLeft(9), False) & "' AND ")
 
         ' 発注番号範囲
         If PI_Joken.TaisyoDen = enmDenpyo.Order Or PI_Joken.TaisyoDen = enmDenpyo.Purchase Then
-            If Trim(PI_Joken.HtuNoFr) <> "" Then strSql.AppendLine(" B.HTU_NO >= '" & Com06_ForSql(PI_Joken.HtuNoFr, False) & "' AND ")
-            If Trim(PI_Joken.HtuNoTo) <> "" Then strSql.AppendLine(" B.HTU_NO <= '" & Com06_ForSql(PI_Joken.HtuNoTo, False) & "' AND ")
+            If Trim(PI_Joken.HtuNoFr) <> "" Then strSql.AppendLine(" B.HTU_NO >= '" & Com06_ForSql(Trim(PI_Joken.HtuNoFr).PadLeft(9), False) & "' AND ")
+            If Trim(PI_Joken.HtuNoTo) <> "" Then strSql.AppendLine(" B.HTU_NO <= '" & Com06_ForSql(Trim(PI_Joken.HtuNoTo).PadLeft(9), False) & "' AND ")
         End If
 
         ' 売上番号範囲
