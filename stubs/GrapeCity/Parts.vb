@@ -53,6 +53,7 @@ Namespace GrapeCity.Win.Editors
             Set(value As ButtonVisibility)
                 _visible = value
                 If ButtonControl IsNot Nothing Then ButtonControl.Visible = (value = ButtonVisibility.ShowAlways)
+                If Owner IsNot Nothing Then Owner.KeepTextClearOfSideButtons()
             End Set
         End Property
 
@@ -85,11 +86,14 @@ Namespace GrapeCity.Win.Editors
             ButtonControl.Visible = (_visible = ButtonVisibility.ShowAlways)
             ButtonControl.Enabled = _enabled
             If Not owner.Controls.Contains(ButtonControl) Then owner.Controls.Add(ButtonControl)
+            owner.KeepTextClearOfSideButtons()
         End Sub
 
         Friend Sub Detach()
             If Owner IsNot Nothing AndAlso ButtonControl IsNot Nothing Then Owner.Controls.Remove(ButtonControl)
+            Dim wasOwner = Owner
             Owner = Nothing
+            If wasOwner IsNot Nothing Then wasOwner.KeepTextClearOfSideButtons()
         End Sub
     End Class
 
