@@ -246,8 +246,8 @@ Partial Public Class FRM_D11_001
                     Dim IsOverSaiban As Boolean = False
                     '通常時採番管理外チェックは売上No（伝票No）で行う
                     If m_Saiban.MAX_NO <> 0 Then
-                        ' When editing, the numbering range is checked against DATA_NO. Delete
-                        ' mode checks JDATA_NO instead.
+                        ' The numbering range is checked against the slip's own DATA_NO, when
+                        ' editing as when deleting.
                         If (m_Saiban.MIN_NO > m_UriNew.DATA_NO) OrElse (m_UriNew.DATA_NO > m_Saiban.MAX_NO) Then
                             IsOverSaiban = True
                         End If
@@ -345,11 +345,11 @@ Partial Public Class FRM_D11_001
 
                 Dim IsOverSaiban As Boolean = False
                 If m_Saiban.MAX_NO <> 0 Then
-                    If (m_Saiban.MIN_NO > m_UriNew.JDATA_NO) OrElse (m_UriNew.JDATA_NO > m_Saiban.MAX_NO) Then
+                    If (m_Saiban.MIN_NO > m_UriNew.DATA_NO) OrElse (m_UriNew.DATA_NO > m_Saiban.MAX_NO) Then
                         IsOverSaiban = True
                     End If
                 Else
-                    If (m_Saiban.MIN_NO > m_UriNew.JDATA_NO) Then
+                    If (m_Saiban.MIN_NO > m_UriNew.DATA_NO) Then
                         IsOverSaiban = True
                     End If
                 End If

@@ -539,16 +539,16 @@ Partial Public Class FRM_D31_001
                         '採番範囲外なら、「消費税データ」設定を確認して、Delをダフルにするかを決定
                         '----------------------------------------------
                         Dim isOutOfRange As Boolean = False
-                        ' This is the same range rule as for modification, but it is tested
-                        ' against HDATA_NO.
+                        ' This is the same range rule as for modification, on the slip's own
+                        ' DATA_NO.
                         If Not m_Saiban.MAX_NO = 0 Then
                             '最大採番値(変更日時点)0以外
-                            If (m_Saiban.MIN_NO > m_SirNew.HDATA_NO OrElse m_SirNew.HDATA_NO > m_Saiban.MAX_NO) Then
+                            If (m_Saiban.MIN_NO > m_SirNew.DATA_NO OrElse m_SirNew.DATA_NO > m_Saiban.MAX_NO) Then
                                 isOutOfRange = True
                             End If
                         Else
                             '最大採番値(変更日時点)0
-                            If m_Saiban.MIN_NO > m_SirNew.HDATA_NO Then
+                            If m_Saiban.MIN_NO > m_SirNew.DATA_NO Then
                                 isOutOfRange = True
                             End If
                         End If

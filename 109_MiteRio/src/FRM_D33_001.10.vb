@@ -346,16 +346,16 @@ Partial Public Class FRM_D33_001
 
                     '採番範囲外チェック
                     WW_OK = False
-                    ' Delete mode tests HDATA_NO against the numbering range, while edit mode
-                    ' tests DATA_NO.
+                    ' Delete mode tests the slip's own DATA_NO against the numbering range, as edit
+                    ' mode does.
                     If m_Saiban.MAX_NO <> 0 Then
                         '     範囲チェックが必要
-                        If m_Saiban.MIN_NO > m_SirNew.HDATA_NO OrElse _
-                           m_SirNew.HDATA_NO > m_Saiban.MAX_NO Then
+                        If m_Saiban.MIN_NO > m_SirNew.DATA_NO OrElse _
+                           m_SirNew.DATA_NO > m_Saiban.MAX_NO Then
                             WW_OK = True
                         End If
                     Else
-                        If m_Saiban.MIN_NO > m_SirNew.HDATA_NO Then
+                        If m_Saiban.MIN_NO > m_SirNew.DATA_NO Then
                             WW_OK = True
                         End If
                     End If
