@@ -1965,7 +1965,7 @@ Public Class CLS_D21_Htu
 
             SB_W.AppendLine(" " & CStr(WW_TOTAL_KIN) & ", ")
             SB_W.AppendLine(" " & CStr(WW_LINE_CNT) & ", ")
-            SB_W.AppendLine(" 'D31', ")
+            SB_W.AppendLine(" '" & Com06_ForSql(FK01.gstrPgID, False) & "', ")
             SB_W.AppendLine(" N'" & FK01.gstrTanmatuName & "', ")
             SB_W.AppendLine(" '" & Com06_ForSql(PI_MntYmd, False) & "', ")
             SB_W.AppendLine(" '" & Com06_ForSql(PI_MntYmd, False) & "', ")
@@ -2105,7 +2105,7 @@ Public Class CLS_D21_Htu
 
             SB_W.AppendLine(" TOTAL_KIN = " & CStr(WW_TOTAL_KIN) & ", ")
             SB_W.AppendLine(" LINE_CNT = " & CStr(WW_LINE_CNT) & ", ")
-            SB_W.AppendLine(" MNT_PG_ID = 'D31', ")
+            SB_W.AppendLine(" MNT_PG_ID = '" & Com06_ForSql(FK01.gstrPgID, False) & "', ")
             SB_W.AppendLine(" MNT_PC_NM = N'" & FK01.gstrTanmatuName & "', ")
             SB_W.AppendLine(" MNT_YMD = '" & Com06_ForSql(PI_MntYmd, False) & "', ")
             SB_W.AppendLine(" CHG_YMD = '" & Com06_ForSql(PI_MntYmd, False) & "', ")
@@ -2652,7 +2652,7 @@ Public Class CLS_D21_Htu
         Dim sb_w As New StringBuilder
 
         'プログラムＩＤ
-        '更新ボタン押下     ：D31
+        '更新ボタン押下     ：起動したプログラム（D21、D31 …）
 
         Try
             PO_ErrMsg = ""
@@ -2756,7 +2756,7 @@ Public Class CLS_D21_Htu
             sb_w.AppendLine(" HH.IMPORT_FL, ")
             sb_w.AppendLine(" HH.TOTAL_KIN, ")
             sb_w.AppendLine(" HH.LINE_CNT, ")
-            sb_w.AppendLine(" 'D31', ")
+            sb_w.AppendLine(" '" & Com06_ForSql(FK01.gstrPgID, False) & "', ")
             sb_w.AppendLine(" '" & FK01.gstrTanmatuName & "', ")
             sb_w.AppendLine(" '" & CStr(PI_LogKbn) & "', ")
             sb_w.AppendLine(" HH.TRK_YMD, ")

@@ -80,13 +80,14 @@ Public Class D21Tests
         End Using
 
         Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT H.HTU_NO, H.TAN_CD, H.NOUKI_YMD AS H_NOUKI, B.DENKU_CD, B.HIN_CD, B.KAZEI_CD, B.SUR, B.TANKA, B.KIN, B.ZEI, B.NOUKI_YMD" &
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.HTU_NO, H.TAN_CD, H.MNT_PG_ID, H.NOUKI_YMD AS H_NOUKI, B.DENKU_CD, B.HIN_CD, B.KAZEI_CD, B.SUR, B.TANKA, B.KIN, B.ZEI, B.NOUKI_YMD" &
                                      " FROM D21_HTU_HD H INNER JOIN D22_HTU_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.HDATA_NO = H.HDATA_NO" &
                                      " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd", ds, "D21",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
         Dim rows As DataRowCollection = ds.Tables("D21").Rows
         Assert.Equal(1, rows.Count)
         Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
+        Assert.Equal("D21", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal(nouki.ToString("yyyyMMdd"), rows(0)("H_NOUKI").ToString.Trim)
         Assert.Equal("010", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)

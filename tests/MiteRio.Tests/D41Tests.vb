@@ -96,12 +96,13 @@ Public Class D41Tests
         Assert.Single(msgs.Where(Function(m) m IsNot Nothing AndAlso m.StartsWith("登録した伝票No")))
         Dim ds As New DataSet
         Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(
-            "SELECT H.DENKU_CD, H.IN_YMD, B.HIN_CD, B.SUR, B.TANKA, B.KIN FROM D41_NYUSYU_HD AS H" &
+            "SELECT H.DENKU_CD, H.IN_YMD, H.MNT_PG_ID, B.HIN_CD, B.SUR, B.TANKA, B.KIN FROM D41_NYUSYU_HD AS H" &
             " INNER JOIN D42_NYUSYU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
             " WHERE H.KAISYA_CD = @kai AND H.NYUSOUKO_CD = @souko", ds, "D41", New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO)))
         Dim rows As DataRowCollection = ds.Tables("D41").Rows
         Assert.Equal(1, rows.Count)
         Assert.Equal("711", rows(0)("DENKU_CD").ToString.Trim)
+        Assert.Equal("D41", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
         Assert.Equal(100D, CDec(rows(0)("TANKA")))
         Assert.Equal(5D * SurFugo711(), CDec(rows(0)("SUR")))
