@@ -52,10 +52,8 @@ Public Class D11Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "売上テスト商品"))))
     End Sub
 
-    <Fact>
-    Public Sub F5_NewSale_WritesHeaderAndDetail()
-        AddMasters()
-        Dim msgs As List(Of String)
+    ''' <summary>画面で新規の売上伝票（商品 5 個 × 1,000 円）を入れて F5：出たメッセージ</summary>
+    Private Function SaveNewSale() As List(Of String)
         Using f As New FRM_D11_001()
             f.Show()
             Application.DoEvents()
@@ -73,9 +71,14 @@ Public Class D11Tests
             EnterCell(f, 4, C_HIN)
             EnterCell(f, 16, 5D)
             EnterCell(f, 24, 1000D)
-            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+            Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
+    End Function
 
+    <Fact>
+    Public Sub F5_NewSale_WritesHeaderAndDetail()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewSale()
         Dim ds As New DataSet
         FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.TAN_CD, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
                                      " FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
@@ -91,6 +94,39 @@ Public Class D11Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
         Assert.Contains("伝票No[" & rows(0)("DEN_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+    <Fact>
+    Public Sub F9_SaleFromNoOrder_DeletesSlip()
+        AddMasters()
+        SaveNewSale()
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO, DEN_NO FROM D11_URI_HD WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd", ds, "D11",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK)))
+        Dim dataNo As Integer = CInt(ds.Tables("D11").Rows(0)("DATA_NO"))
+        Dim msgs As List(Of String)
+        Using f As New FRM_D11_001()
+            f.Show()
+            Application.DoEvents()
+            '削除（F9）で伝票No を入れて Enter、更新（F5）で「はい」
+            Invoke(f, "SubF9Syori")
+            Dim dn As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNo")
+            dn.Text = CStr(ds.Tables("D11").Rows(0)("DEN_NO"))
+            dn.Modified = True
+            msgs = WithMessages(f, Sub() Invoke(f, "txtDenNo_KeyDown", dn, New KeyEventArgs(Keys.Enter)), Sub(texts) Application.DoEvents())
+            msgs.AddRange(WithMessages(f, Sub() Invoke(f, "SubF5Syori"), DialogResult.Yes))
+        End Using
+        Assert.DoesNotContain(msgs, Function(m) m IsNot Nothing AndAlso m.Contains("番号範囲外"))
+        For Each tbl As String In New String() {"D11_URI_HD", "D12_URI_BD"}
+            Dim dt As New DataSet
+            FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO = @no", dt, "T",
+                                         New SqlParameter("@kai", C_KAI), New SqlParameter("@no", dataNo))
+            Assert.True(dt.Tables("T").Rows.Count = 0, tbl & ": " & String.Join(" / ", msgs))
+        Next
+        Dim lg As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT LOG_FL FROM DR11_URI_HD_LOG WHERE KAISYA_CD = @kai AND DATA_NO = @no AND LOG_FL = @del", lg, "LOG",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@no", dataNo), New SqlParameter("@del", CInt(FKDef.genmLogKbn.Delete)))
+        Assert.NotEmpty(lg.Tables("LOG").Rows)
     End Sub
 
 End Class

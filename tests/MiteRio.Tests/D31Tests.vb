@@ -52,10 +52,8 @@ Public Class D31Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "仕入テスト商品"))))
     End Sub
 
-    <Fact>
-    Public Sub F5_NewPurchase_WritesHeaderAndDetail()
-        AddMasters()
-        Dim msgs As List(Of String)
+    ''' <summary>画面で新規の仕入伝票（商品 10 個 × 500 円）を入れて F5：出たメッセージ</summary>
+    Private Function SaveNewPurchase() As List(Of String)
         Using f As New FRM_D31_001()
             f.Show()
             Application.DoEvents()
@@ -79,9 +77,14 @@ Public Class D31Tests
             Invoke(f, "SpdInput_On_Sur", 0, True)
             sh.Cells(1, 13).Value = 500D
             Invoke(f, "SpdInput_On_Tanka", 0, True)
-            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+            Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
+    End Function
 
+    <Fact>
+    Public Sub F5_NewPurchase_WritesHeaderAndDetail()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewPurchase()
         Dim ds As New DataSet
         FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.TAN_CD, H.TOTAL_KIN, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.KAZEI_CD FROM D31_SIR_HD H" &
                                      " INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
@@ -98,6 +101,39 @@ Public Class D31Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal("Q2", rows(0)("KAZEI_CD").ToString.Trim)
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
+    End Sub
+
+    <Fact>
+    Public Sub F9_PurchaseFromNoOrder_DeletesSlipAndStock()
+        AddMasters()
+        SaveNewPurchase()
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO, DEN_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", ds, "D31",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR)))
+        Dim dataNo As Integer = CInt(ds.Tables("D31").Rows(0)("DATA_NO"))
+        Dim msgs As List(Of String)
+        Using f As New FRM_D31_001()
+            f.Show()
+            Application.DoEvents()
+            '削除（F9）で伝票No を入れて Enter、更新（F5）で「はい」
+            Invoke(f, "SubF9Syori")
+            Dim dn As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNo")
+            dn.Text = CStr(ds.Tables("D31").Rows(0)("DEN_NO"))
+            dn.Modified = True
+            msgs = WithMessages(f, Sub() Invoke(f, "txtDenNo_KeyDown", dn, New KeyEventArgs(Keys.Enter)), Sub(texts) Application.DoEvents())
+            msgs.AddRange(WithMessages(f, Sub() Invoke(f, "SubF5Syori"), DialogResult.Yes))
+        End Using
+        Assert.DoesNotContain(msgs, Function(m) m IsNot Nothing AndAlso m.Contains("番号範囲外"))
+        For Each tbl As String In New String() {"D31_SIR_HD", "D32_SIR_BD", "R31_SOUKO_HIN"}
+            Dim dt As New DataSet
+            FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO = @no", dt, "T",
+                                         New SqlParameter("@kai", C_KAI), New SqlParameter("@no", dataNo))
+            Assert.True(dt.Tables("T").Rows.Count = 0, tbl & ": " & String.Join(" / ", msgs))
+        Next
+        Dim lg As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT LOG_FL FROM DR31_SIR_HD_LOG WHERE KAISYA_CD = @kai AND DATA_NO = @no AND LOG_FL = @del", lg, "LOG",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@no", dataNo), New SqlParameter("@del", CInt(FKDef.genmLogKbn.Delete)))
+        Assert.NotEmpty(lg.Tables("LOG").Rows)
     End Sub
 
 End Class

@@ -119,9 +119,9 @@ Public MustInherit Class ProgramTestBase
 
     ''' <summary>
     ''' PI_Action を実行して更新の非同期処理（bgwKousin）が終わり、画面が使えるようになってメッセージが出るまで、
-    ''' 開いたメッセージボックスの文言を集めて閉じる
+    ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer があればそれで答える）
     ''' </summary>
-    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
+    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, Optional ByVal PI_Answer As DialogResult = DialogResult.None) As List(Of String)
         Return WithMessages(PI_Main, PI_Action,
             Sub(texts)
                 Dim bw = CType(PI_Main.GetType().GetProperty("bgwKousin", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Main), BackgroundWorker)
@@ -131,14 +131,15 @@ Public MustInherit Class ProgramTestBase
                     Threading.Thread.Sleep(20)
                     Application.DoEvents()
                 Loop While (bw.IsBusy OrElse Not PI_Main.Enabled OrElse texts.Count = 0) AndAlso sw.Elapsed.TotalSeconds < 30
-            End Sub)
+            End Sub, PI_Answer)
     End Function
 
     ''' <summary>
     ''' PI_Action を実行して PI_Wait（集めた文言を受け取り、画面の処理が終わるまでメッセージを回す）が戻るまで、
-    ''' 開いたメッセージボックスの文言を集めて閉じる
+    ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer があればそれで答える）
     ''' </summary>
-    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Wait As Action(Of List(Of String))) As List(Of String)
+    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Wait As Action(Of List(Of String)),
+                                           Optional ByVal PI_Answer As DialogResult = DialogResult.None) As List(Of String)
         Dim texts As New List(Of String)
         Dim handled As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
@@ -151,7 +152,12 @@ Public MustInherit Class ProgramTestBase
                         For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
                             If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
                         Next
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        '確認（はい／いいえ）には PI_Answer で答える（None なら閉じる）
+                        If PI_Answer = DialogResult.None Then
+                            frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        Else
+                            frm.BeginInvoke(New Action(Sub() frm.DialogResult = PI_Answer))
+                        End If
                     Next
                 End Sub
             t.Start()
