@@ -84,6 +84,10 @@ Public Class D01Tests
             tan.Text = "9999"
             tan.Modified = True
             Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            '明細の見出しは見積の項目（数量・単価の列）
+            Dim hd As FarPoint.Win.Spread.ColumnHeader = Ctl(Of FpSpread)(f, "spd1").ActiveSheet.ColumnHeader
+            Assert.Equal("見積数量", hd.Cells(1, 7).Text)
+            Assert.Equal("見積単価", hd.Cells(1, 10).Text)
             '1明細目：商品コード（項目4 HIN_CD）・見積数量（項目11 SUR）・見積単価（項目19 TANKA）
             EnterCell(f, 4, C_HIN)
             EnterCell(f, 11, 5D)
