@@ -370,8 +370,22 @@ Partial Public Class StocktakeEntryForm
             '明細部にインポートした内容を表示
             Dim obj As New StocktakeImportForm
             ' ShowDialog is modal, so this method does not return until the import screen is
-            ' closed.
-            obj.ShowDialog()
+            ' closed. After an import (OK) the counts of the work table go into the matching lines.
+            If obj.ShowDialog() <> DialogResult.OK Then Exit Sub
+            Dim ds As DataSet = Nothing
+            If GetTanaWK(ds, ErrMsg) <> 0 OrElse ds Is Nothing Then Exit Sub
+            For Each dr As DataRow In ds.Tables(0).Rows
+                For i As Integer = 0 To m_Meisai.Count - 1
+                    If m_Meisai(i).HIN_CD = Trim(CStr(dr("HIN_CD"))) AndAlso (Not LotRadio.Checked OrElse
+                       (m_Meisai(i).LOT_NO = Trim(CStr(dr("LOT_NO"))) AndAlso m_Meisai(i).LOT_RENBAN = CInt(dr("LOT_RENBAN")))) Then
+                        With m_SpdInfo.Fld(fldId.TANA_SUR)
+                            SpdComm.SetCellValue_Decimal(spd1_Main, i * m_SpdInfo.DanSuu + .Dan, .Retu, CDec(dr("SUR")), False)
+                        End With
+                        SpdInput_On_TanaSur(i * m_SpdInfo.DanSuu)
+                    End If
+                Next
+            Next
+            EditorUpdateFromCell()
 
         Catch ex As Exception
             With (New System.Diagnostics.StackTrace()).GetFrame(0)

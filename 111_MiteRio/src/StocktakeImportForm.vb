@@ -7,8 +7,9 @@ Imports System.Text
 ''' StockTakeData). Takes a warehouse, a stocktake date and a count file, rebuilds this terminal's
 ''' stocktake work table WD15_TANA for that warehouse and date (FncMakeWk_All: one row per book
 ''' item/lot), adds one counted row per file line (FncUpdateWK) and shows the imported content per
-''' item/lot in its detail part (GetTanaWK). The caller passes nothing in and reads nothing back,
-''' so the result stays in this dialog and in the work table.
+''' item/lot in its detail part (GetTanaWK). A product the product master lacks is refused. The caller
+''' passes nothing in; closed after an import the dialog returns OK, and the caller takes the counts
+''' from the work table (GetTanaWK) into its own detail lines.
 ''' Count file: one count per line, comma separated, Shift_JIS:
 ''' 品番,数量[,重量[,ロットNo[,ロット連番]]] (the arguments of FncUpdateWK in their order).
 ''' </summary>
@@ -29,6 +30,8 @@ Public Class StocktakeImportForm
     Private WithEvents btnImport As New Button
     Private WithEvents btnClose As New Button
     Private ReadOnly dgvMeisai As New DataGridView
+    ''' <summary>取り込みが済んだか（閉じる時に OK を返し、呼び出し元が明細に入れる）</summary>
+    Private m_Imported As Boolean = False
 
     Public Sub New()
         Dim strMsg As String = ""
@@ -108,6 +111,8 @@ Public Class StocktakeImportForm
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnClose.Click
+        ' After an import the caller takes the counts from the work table into its detail lines.
+        Me.DialogResult = If(m_Imported, DialogResult.OK, DialogResult.Cancel)
         Me.Close()
     End Sub
 
@@ -117,6 +122,7 @@ Public Class StocktakeImportForm
             Me.Cursor = Cursors.WaitCursor
             If FncImport(strMsg) = 0 Then
                 strMsg = ""
+                m_Imported = True
                 MessageBox.Show("インポートしました。", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Finally
@@ -184,6 +190,10 @@ Public Class StocktakeImportForm
                    (f.Length > 2 AndAlso Trim(f(2)) <> "" AndAlso Not Decimal.TryParse(Trim(f(2)), jur)) OrElse
                    (f.Length > 4 AndAlso Trim(f(4)) <> "" AndAlso Not Integer.TryParse(Trim(f(4)), renban)) Then
                     PO_ErrMsg = "取込ファイルの" & (i + 1) & "行目が正しくありません。" & vbCrLf & "（品番,数量,重量,ロットNo,ロット連番）"
+                    Exit Try
+                End If
+                If FK02.FK02_Search_Hin(Trim(f(0)), False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0) <> 0 Then
+                    PO_ErrMsg = "取込ファイルの" & (i + 1) & "行目の商品コード[" & Trim(f(0)) & "]は存在しません。"
                     Exit Try
                 End If
                 lstHinCd.Add(Trim(f(0)))

@@ -35,7 +35,7 @@ Public Class D51Tests
                 "DELETE FROM DR41_NYUSYU_HD_LOG WHERE KAISYA_CD = @kai AND SYUSOUKO_CD = @souko",
                 "DELETE FROM D42_NYUSYU_BD WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_DATA,
                 "DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = @kai AND SYUSOUKO_CD = @souko",
-                "DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD = @hin",
+                "DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZH5%'",
                 "DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD = @souko"}
             FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO), New SqlParameter("@hin", C_HIN))
         Next
@@ -98,10 +98,85 @@ Public Class D51Tests
     End Sub
 
     <Fact>
-    Public Sub F11_Import_PutsBookAndCountedRowsIntoWorkTable()
+    Public Sub F11_ImportedCounts_ReachEntryGridAndAdjustmentSlip()
+        AddMasters()
+        '2品目め：帳簿 5 個
+        Const C_HIN2 As String = "ZH52"
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, LOT_FL, GENKA_HOU, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @cd, 1, 0, 0, 1, '個', 100, GETDATE(), GETDATE())", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN2))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DEN_YMD, INOUT_YMD, DENKU_CD, SUR, ZEIOFF, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @souko, @hin, '7', 999951, 2, '20261101', '20261101', '711', 5, 500, GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO), New SqlParameter("@hin", C_HIN2))))
+        Dim csv As String = Path.Combine(m_dir, "tana.csv")
+        File.WriteAllText(csv, C_HIN & ",8" & vbCrLf & C_HIN2 & ",4" & vbCrLf, Text.Encoding.GetEncoding(932))
+        Dim msgs As New List(Of String)
+        Using f As New StocktakeEntryForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorText)(f, "txtSoukoCd").Text = C_SOUKO
+            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd").Text = C_TANA_YMD
+            Dim hinTo As Ctl_GcCdBox = Ctl(Of Ctl_GcCdBox)(f, "txtHinCd_To")
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "NrmCtl_KeyDown", hinTo, New KeyEventArgs(Keys.Enter)), Sub(t) Application.DoEvents()))
+            'F11：取込画面で倉庫・棚卸日・ファイルを入れてインポート、閉じる（メッセージは閉じる）
+            Dim started As Boolean = False, closing As Boolean = False
+            Dim handled As New HashSet(Of Form)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        Dim dlg As Form = Application.OpenForms.OfType(Of StocktakeImportForm)().FirstOrDefault()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse frm Is dlg OrElse Not frm.Visible OrElse handled.Contains(frm) Then Continue For
+                            handled.Add(frm)
+                            For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                                If fi.FieldType Is GetType(String) Then msgs.Add(CStr(fi.GetValue(frm)))
+                            Next
+                            frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        Next
+                        If dlg Is Nothing OrElse Not dlg.Visible Then Exit Sub
+                        If Not started Then
+                            started = True
+                            Field(Of Ctl_GcColorText)(dlg, "txtSoukoCd").Text = C_SOUKO
+                            Field(Of Ctl_GcColorDate)(dlg, "txtDenYmd").Text = C_TANA_YMD
+                            Field(Of TextBox)(dlg, "txtFile").Text = csv
+                            dlg.BeginInvoke(New Action(Sub() Invoke(dlg, "btnImport_Click", dlg, EventArgs.Empty)))
+                        ElseIf Not closing AndAlso Field(Of Boolean)(dlg, "m_Imported") Then
+                            closing = True
+                            dlg.BeginInvoke(New Action(Sub() Invoke(dlg, "btnClose_Click", dlg, EventArgs.Empty)))
+                        End If
+                    End Sub
+                t.Start()
+                Invoke(f, "SubF11Syori")
+            End Using
+            Assert.Contains("インポートしました。", msgs)
+            '明細の棚卸数量（項目7）に取り込んだ数
+            Dim sh As FarPoint.Win.Spread.SheetView = Ctl(Of FarPoint.Win.Spread.FpSpread)(f, "spd1").ActiveSheet
+            Dim info As SpdComm2.gtypSpdInfo = Field(Of SpdComm2.gtypSpdInfo)(f, "m_SpdInfo")
+            Dim counted As New Dictionary(Of String, Decimal)
+            For r As Integer = 0 To sh.RowCount - 1 Step info.DanSuu
+                counted(CStr(sh.Cells(r + info.Fld(0).Dan, info.Fld(0).Retu).Value).Trim) = CDec(sh.Cells(r + info.Fld(7).Dan, info.Fld(7).Retu).Value)
+            Next
+            Assert.Equal(8D, counted(C_HIN))
+            Assert.Equal(4D, counted(C_HIN2))
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        Assert.Single(msgs.Where(Function(m) m IsNot Nothing AndAlso m.StartsWith("登録した伝票No")))
+        Dim ds As New DataSet
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(
+            "SELECT B.HIN_CD, B.SUR FROM D41_NYUSYU_HD AS H INNER JOIN D42_NYUSYU_BD AS B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+            " WHERE H.KAISYA_CD = @kai AND H.SYUSOUKO_CD = @souko ORDER BY B.HIN_CD", ds, "D41", New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO)))
+        Dim rows As DataRowCollection = ds.Tables("D41").Rows
+        Assert.Equal(2, rows.Count)
+        Assert.Equal(2D, CDec(rows(0)("SUR")))
+        Assert.Equal(1D, CDec(rows(1)("SUR")))
+    End Sub
+
+    <Fact>
+    Public Sub F11_Import_RefusesUnknownProduct()
         AddMasters()
         Dim csv As String = Path.Combine(m_dir, "tana.csv")
-        File.WriteAllText(csv, C_HIN & ",8" & vbCrLf, Text.Encoding.GetEncoding(932))
+        File.WriteAllText(csv, C_HIN & ",8" & vbCrLf & "GZZZ,1" & vbCrLf, Text.Encoding.GetEncoding(932))
         Dim msgs As List(Of String)
         Using f As New StocktakeImportForm()
             f.Show()
@@ -110,22 +185,9 @@ Public Class D51Tests
             Field(Of Ctl_GcColorDate)(f, "txtDenYmd").Text = C_TANA_YMD
             Field(Of TextBox)(f, "txtFile").Text = csv
             msgs = WithMessages(f, Sub() Invoke(f, "btnImport_Click", f, EventArgs.Empty), Sub(t) Application.DoEvents())
-            '明細部：商品ごとの棚卸数
-            Dim grid As DataGridView = Field(Of DataGridView)(f, "dgvMeisai")
-            Assert.Equal(1, grid.Rows.Count)
-            Assert.Equal(8D, CDec(grid.Rows(0).Cells("SUR").Value))
+            Assert.False(Field(Of Boolean)(f, "m_Imported"))
         End Using
-        Assert.Contains("インポートしました。", msgs)
-        Dim ds As New DataSet
-        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(
-            "SELECT DATA_FL, HIN_CD, TANA_SUR FROM WD15_TANA WHERE KAISYA_CD = @kai AND TANID = @tan AND SOUKO_CD = @souko ORDER BY DATA_FL",
-            ds, "WD15", New SqlParameter("@kai", C_KAI), New SqlParameter("@tan", FK01.gstrTanmatu), New SqlParameter("@souko", C_SOUKO)))
-        Dim rows As DataRowCollection = ds.Tables("WD15").Rows
-        Assert.Equal(2, rows.Count)
-        Assert.Equal(0, CInt(rows(0)("DATA_FL")))
-        Assert.Equal(1, CInt(rows(1)("DATA_FL")))
-        Assert.Equal(C_HIN, rows(1)("HIN_CD").ToString.Trim)
-        Assert.Equal(8D, CDec(rows(1)("TANA_SUR")))
+        Assert.Contains(msgs, Function(m) m IsNot Nothing AndAlso m.Contains("[GZZZ]は存在しません"))
     End Sub
 
 End Class
