@@ -370,8 +370,13 @@ Partial Public Class StocktakeEntryForm
             '明細部にインポートした内容を表示
             Dim obj As New StocktakeImportForm
             ' ShowDialog is modal, so this method does not return until the import screen is
-            ' closed. After an import (OK) the counts of the work table go into the matching lines.
+            ' closed. After an import (OK) the book stock of the imported warehouse and date is
+            ' listed (as Enter on the key does) and the counts of the work table go into its lines.
             If obj.ShowDialog() <> DialogResult.OK Then Exit Sub
+            txtSoukoCd.Text = m_Joken.SoukoCd
+            txtDenYmd.Text = m_Joken.DenYmd
+            BeginAddItems()
+            If m_Mode <> MyMode.AddDetail Then Exit Sub
             Dim ds As DataSet = Nothing
             If GetTanaWK(ds, ErrMsg) <> 0 OrElse ds Is Nothing Then Exit Sub
             For Each dr As DataRow In ds.Tables(0).Rows
@@ -386,6 +391,7 @@ Partial Public Class StocktakeEntryForm
                 Next
             Next
             EditorUpdateFromCell()
+            ChangeKosinBtnStateToCanUse()
 
         Catch ex As Exception
             With (New System.Diagnostics.StackTrace()).GetFrame(0)

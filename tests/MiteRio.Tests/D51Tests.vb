@@ -115,11 +115,7 @@ Public Class D51Tests
         Using f As New StocktakeEntryForm()
             f.Show()
             Application.DoEvents()
-            Ctl(Of Ctl_GcColorText)(f, "txtSoukoCd").Text = C_SOUKO
-            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd").Text = C_TANA_YMD
-            Dim hinTo As Ctl_GcCdBox = Ctl(Of Ctl_GcCdBox)(f, "txtHinCd_To")
-            Assert.Empty(WithMessages(f, Sub() Invoke(f, "NrmCtl_KeyDown", hinTo, New KeyEventArgs(Keys.Enter)), Sub(t) Application.DoEvents()))
-            'F11：取込画面で倉庫・棚卸日・ファイルを入れてインポート、閉じる（メッセージは閉じる）
+            '倉庫・商品指定のまま F11：取込画面で倉庫・棚卸日・ファイルを入れてインポート、閉じる（メッセージは閉じる）
             Dim started As Boolean = False, closing As Boolean = False
             Dim handled As New HashSet(Of Form)
             Using t As New Timer With {.Interval = 200}
@@ -150,7 +146,7 @@ Public Class D51Tests
                 Invoke(f, "SubF11Syori")
             End Using
             Assert.Contains("インポートしました。", msgs)
-            '明細の棚卸数量（項目7）に取り込んだ数
+            '取り込んだ倉庫の帳簿在庫が明細に出て、棚卸数量（項目7）に取り込んだ数
             Dim sh As FarPoint.Win.Spread.SheetView = Ctl(Of FarPoint.Win.Spread.FpSpread)(f, "spd1").ActiveSheet
             Dim info As SpdComm2.gtypSpdInfo = Field(Of SpdComm2.gtypSpdInfo)(f, "m_SpdInfo")
             Dim counted As New Dictionary(Of String, Decimal)
@@ -159,6 +155,7 @@ Public Class D51Tests
             Next
             Assert.Equal(8D, counted(C_HIN))
             Assert.Equal(4D, counted(C_HIN2))
+            Assert.True(Ctl(Of Button)(f, "btnF5").Enabled)
             msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
         Assert.Single(msgs.Where(Function(m) m IsNot Nothing AndAlso m.StartsWith("登録した伝票No")))
