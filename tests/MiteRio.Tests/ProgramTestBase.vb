@@ -119,9 +119,9 @@ Public MustInherit Class ProgramTestBase
 
     ''' <summary>
     ''' PI_Action を実行して更新の非同期処理（bgwKousin）が終わり、画面が使えるようになってメッセージが出るまで、
-    ''' 開いたメッセージボックスの文言を集めて閉じる
+    ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer があればそれで答える）
     ''' </summary>
-    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action) As List(Of String)
+    Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, Optional ByVal PI_Answer As DialogResult = DialogResult.None) As List(Of String)
         Return WithMessages(PI_Main, PI_Action,
             Sub(texts)
                 Dim bw = CType(PI_Main.GetType().GetProperty("bgwKousin", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(PI_Main), BackgroundWorker)
@@ -131,12 +131,13 @@ Public MustInherit Class ProgramTestBase
                     Threading.Thread.Sleep(20)
                     Application.DoEvents()
                 Loop While (bw.IsBusy OrElse Not PI_Main.Enabled OrElse texts.Count = 0) AndAlso sw.Elapsed.TotalSeconds < 30
-            End Sub)
+            End Sub, PI_Answer)
     End Function
 
     ''' <summary>
     ''' PI_Action を実行して PI_Wait（集めた文言を受け取り、画面の処理が終わるまでメッセージを回す）が戻るまで、
     ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer を渡せば、閉じずにその答えで閉じる：確認に「はい」と答えるなど）
+    ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer があればそれで答える）
     ''' </summary>
     Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Wait As Action(Of List(Of String)),
                                            Optional ByVal PI_Answer As DialogResult = DialogResult.None) As List(Of String)
@@ -157,6 +158,8 @@ Public MustInherit Class ProgramTestBase
                         Else
                             Dim box As Form = frm
                             frm.BeginInvoke(New Action(Sub() box.DialogResult = PI_Answer))
+                        '確認（はい／いいえ）には PI_Answer で答える（None なら閉じる）
+                            frm.BeginInvoke(New Action(Sub() frm.DialogResult = PI_Answer))
                         End If
                     Next
                 End Sub
