@@ -57,6 +57,8 @@ Namespace GrapeCity.Win.Editors
         Public Property Visible As Boolean = True
         ''' <summary>False: the row is listed greyed and the user can't pick it.</summary>
         Public Property Enabled As Boolean = True
+        ''' <summary>The box whose list holds this row (set when added), told when the row's text changes.</summary>
+        Friend Owner As GcComboBox
 
         ''' <summary>The text of the first sub-item (setting it sets that sub-item's value).</summary>
         Public Property Text As String
@@ -66,6 +68,7 @@ Namespace GrapeCity.Win.Editors
             Set(value As String)
                 If SubItems.Count = 0 Then SubItems.Add(New SubItem())
                 SubItems(0).Value = value
+                If Owner IsNot Nothing Then Owner.OnItemsChanged(Owner.Items.IndexOf(Me), 0)
             End Set
         End Property
 
@@ -98,6 +101,7 @@ Namespace GrapeCity.Win.Editors
 
         Protected Overrides Sub InsertItem(index As Integer, item As ListItem)
             MyBase.InsertItem(index, item)
+            item.Owner = _owner
             _owner.OnItemsChanged(index, 1)
         End Sub
 
