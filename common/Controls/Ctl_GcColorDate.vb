@@ -70,14 +70,16 @@ Public Class Ctl_GcColorDate
     ''' <summary>
     ''' 日付を yyyyMMdd で（空は ""）。画面には yyyy/MM/dd で出し、呼び出し側は 8 桁の日付文字列として
     ''' 比べ・保存し、Com06_DayFmt で / 付きに直す。yyyyMMdd と yyyy/MM/dd のどちらでも設定できる。
+    ''' コードが入力フィールド（Fields）を決めた欄はその形で（月・日なら MM月dd日、年・月なら yyyyMM）。
     ''' </summary>
     <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
     Public Overrides Property Text As String
         Get
-            ' No date: the base text ("" unless the box is being typed in, or its shown text while that is
-            ' replaced, which Mono's TextBox compares a new text with; "" here would keep a cleared date shown)
-            If Not Me.Value.HasValue Then Return MyBase.Text
-            Return Me.Value.Value.ToString("yyyyMMdd", Globalization.CultureInfo.InvariantCulture)
+            ' No date, or the shown text being replaced: the base text ("" unless the box is being typed in, or its
+            ' shown text, which Mono's TextBox compares a new text with; "" here would keep a cleared date shown,
+            ' the date as the fields write it would keep the old text when it reads the same)
+            If Not Me.Value.HasValue OrElse Me.UpdatingText Then Return MyBase.Text
+            Return Me.Value.Value.ToString(If(Me.Fields.Count = 0, "yyyyMMdd", String.Concat(Me.Fields)), Globalization.CultureInfo.InvariantCulture)
         End Get
         Set(value As String)
             MyBase.Text = value
@@ -175,18 +177,4 @@ Public Class Ctl_GcColorDate_NoFormat
     Public Sub New(ByVal container As IContainer)
         MyBase.New(container)
     End Sub
-
-    ''' <summary>
-    ''' 日付を入力フィールド（Fields）の形で（年・月のフィールドなら yyyyMM、空は ""）。Fields がなければ yyyyMMdd。
-    ''' </summary>
-    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
-    Public Overrides Property Text As String
-        Get
-            If Not Me.Value.HasValue OrElse Me.Fields.Count = 0 Then Return MyBase.Text
-            Return Me.Value.Value.ToString(String.Concat(Me.Fields), Globalization.CultureInfo.InvariantCulture)
-        End Get
-        Set(value As String)
-            MyBase.Text = value
-        End Set
-    End Property
 End Class

@@ -46,6 +46,13 @@ Namespace GrapeCity.Win.Editors
             End Set
         End Property
 
+        ''' <summary>Whether the shown text is being replaced (Text then answers the box's own text).</summary>
+        Protected ReadOnly Property UpdatingText As Boolean
+            Get
+                Return _updating
+            End Get
+        End Property
+
         ''' <summary>The value as the input fields write it.</summary>
         Protected MustOverride Function FormatEdit() As String
         ''' <summary>Text while the user edits: what is typed, unless the control writes it otherwise.</summary>

@@ -1,0 +1,66 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 012 仕入分析表（LS41）：推移表は期間の欄を年・月にして、その月ごとの仕入実績を仕入先別に出す。
+''' 画面は Main と同じく New FRM_LS41_001 で作って表示し、帳票種別を推移表にして集計（F1）の処理を呼ぶ（表示が要る：xvfb-run）。
+''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。仕入先 ZT41 と計上済みの仕入（2026年11月度、5,000円）を入れ、後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class LS41Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_SIR As String = "ZT41"
+    Private Const C_DATA_NO As Integer = 990041
+
+    Public Sub New()
+        MyBase.New("LS41", C_KAI, PI_PgNm:="仕入分析表")
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @kai AND DATA_NO = @no", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_DATA_NO))
+        FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND DATA_NO = @no", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_DATA_NO))
+        FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Search_Trend_ShowsThePurchaseInItsMonth()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, SIME_YMD1, OYA_FL, GENKAKE_FL, TAX_PROC_FL, TUKA_CD, SIRSK_SYUBETU, SHA_FL, FB_TESURYO, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @cd, @cd, 1, 99, 1, 1, 0, 'JPY', '0', '0', '0', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, SIRSK_CD, KEIJO_FL, DEN_YMD, MON_SIMYMD) VALUES (@kai, @no, @cd, 1, '20261110', '20261199')",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_DATA_NO), New SqlParameter("@cd", C_SIR))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, DENKU_CD, ZEIOFF) VALUES (@kai, @no, 1, '110', 5000)",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_DATA_NO))))
+
+        Dim f As FRM_LS41_001 = Nothing
+        WithMessages(Nothing, Sub() f = New FRM_LS41_001(), Sub(texts)
+                                                              End Sub)
+        Using f
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = 1     '推移表
+            Ctl(Of Ctl_GcColorDate)(f, "txtKikanFr").Value = New Date(2026, 10, 1)
+            Ctl(Of Ctl_GcColorDate)(f, "txtKikanTo").Value = New Date(2026, 12, 1)
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(texts) Application.DoEvents())
+            Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m)))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim col As Func(Of String, Integer) = Function(t) Enumerable.Range(0, sh.ColumnCount).First(Function(i) sh.ColumnHeader.Cells(0, i).Text = t)
+            Dim r As Integer = Enumerable.Range(0, sh.RowCount).First(Function(i) sh.Cells(i, col("仕入先コード")).Text.Trim = C_SIR)
+            Dim c As Integer = col("2026年11月度")
+            Assert.Equal(5000D, SpdComm.GetCellValue_Decimal(sh, r + 1, c))
+            Assert.Equal(0D, SpdComm.GetCellValue_Decimal(sh, r + 1, c - 1))
+        End Using
+    End Sub
+
+End Class
