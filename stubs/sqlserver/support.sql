@@ -128,6 +128,24 @@ BEGIN
         END LOOP;
     END LOOP;
 END $$;
+-- ... where an empty string stored into a date column is 1900-01-01, as SQL Server converts it
+DO $$
+DECLARE
+    s text; d text; fn text;
+BEGIN
+    FOREACH s IN ARRAY ARRAY['text', 'character varying', 'character'] LOOP
+        FOREACH d IN ARRAY ARRAY['timestamp without time zone', 'date'] LOOP
+            fn := 'tsql_str_' || replace(d, ' ', '_');
+            EXECUTE format('CREATE OR REPLACE FUNCTION public.%I(x %s) RETURNS %s LANGUAGE sql IMMUTABLE AS '
+                           '$f$ SELECT CASE WHEN trim(x) = %L THEN %L::%s ELSE %s(x::cstring%s) END $f$',
+                           fn, s, d, '', '1900-01-01', d,
+                           CASE WHEN d = 'date' THEN 'date_in' ELSE 'timestamp_in' END,
+                           CASE WHEN d = 'date' THEN '' ELSE ', 0, -1' END);
+            EXECUTE format('DROP CAST IF EXISTS (%s AS %s)', s, d);
+            EXECUTE format('CREATE CAST (%s AS %s) WITH FUNCTION public.%I(%s) AS ASSIGNMENT', s, d, fn, s);
+        END LOOP;
+    END LOOP;
+END $$;
 -- RTRIM/LTRIM of a number (SQL Server converts it to a string first)
 CREATE OR REPLACE FUNCTION public.rtrim(x numeric) RETURNS text
     LANGUAGE sql IMMUTABLE AS $$ SELECT x::text $$;

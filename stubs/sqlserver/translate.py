@@ -599,6 +599,14 @@ def _insert(toks, info):
                        for t in toks[vi + 1:])
         return Stmt("dml", "INSERT INTO %s%s VALUES%s" % (qi(name), cols, vals), curcmd=0xC3)
     tree = _tsql_parse(_text(toks))
+    # INSERT ... SELECT '' AS col: SQL Server converts '' to the column's type (1900-01-01 for a date);
+    # typed as text it goes through the assignment casts of support.sql
+    sel = tree.expression if isinstance(tree, exp.Insert) else None
+    if isinstance(sel, exp.Select):
+        for e in sel.expressions:
+            lit = e.this if isinstance(e, exp.Alias) else e
+            if _is_empty_string(lit):
+                lit.replace(exp.Cast(this=lit.copy(), to=exp.DataType.build("TEXT")))
     return Stmt("dml", _pg(tree), curcmd=0xC3)
 
 
