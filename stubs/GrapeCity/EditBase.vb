@@ -293,6 +293,32 @@ Namespace GrapeCity.Win.Editors
             MyBase.OnEnter(e)
             If HighlightText AndAlso IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf SelectAll))
         End Sub
+
+        Private _inMessage As Integer
+        Private _modifiedPending As Boolean
+
+        ''' <summary>Mono's TextBox sets Modified at a keystroke before the typed text is in: ModifiedChanged
+        ''' waits until the message is done, so that its handlers read the changed text.</summary>
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            _inMessage += 1
+            Try
+                MyBase.WndProc(m)
+            Finally
+                _inMessage -= 1
+            End Try
+            If _inMessage = 0 AndAlso _modifiedPending Then
+                _modifiedPending = False
+                MyBase.OnModifiedChanged(EventArgs.Empty)
+            End If
+        End Sub
+
+        Protected Overrides Sub OnModifiedChanged(e As EventArgs)
+            If _inMessage > 0 Then
+                _modifiedPending = True
+                Return
+            End If
+            MyBase.OnModifiedChanged(e)
+        End Sub
 #End Region
 
 #Region "spin and drop-down (overridden by the controls that have them)"
