@@ -1,5 +1,5 @@
 ''' <summary>
-''' Named search conditions stored in C15_UNYO under PG_ID 'LS03' with keys of the form
+''' Named search conditions stored in C15_UNYO under the running program's PG_ID (gstrPgID) with keys of the form
 ''' "Joken&lt;n&gt;_...", where n is the condition number.
 ''' </summary>
 Module FK12_Joken
@@ -28,7 +28,7 @@ Module FK12_Joken
             ' Keys must end with "JokenNm". The NOT clauses below drop the export and
             ' last-selected rows that also end that way.
             SQLSb.AppendLine(" UNYO_KEY LIKE '%JokenNm' AND ")
-            SQLSb.AppendLine(" PG_ID = 'LS03' AND ")
+            SQLSb.AppendLine(" PG_ID = @PG_ID AND ")
             SQLSb.AppendLine(" NOT (UNYO_KEY LIKE 'Exp_Edit%') AND ")
             SQLSb.AppendLine(" NOT (UNYO_KEY LIKE 'Exp_Pivt%') AND ")
             SQLSb.AppendLine(" NOT (UNYO_KEY = 'ZenkaiJokenNm') AND ")
@@ -38,7 +38,7 @@ Module FK12_Joken
             ds = New DataSet()
 
             'SQL発行
-            If gcnnMain.ExecuteAdapter(SQLSb.ToString(), ds, "") < 0 Then
+            If gcnnMain.ExecuteAdapter(SQLSb.ToString(), ds, "", New System.Data.SqlClient.SqlParameter("@PG_ID", gstrPgID)) < 0 Then
                 PO_ErrMsg = "運用設定マスタから条件名の取得に失敗しました。"
                 GoTo exit_function
             End If
@@ -91,14 +91,14 @@ exit_function:
             sb.AppendLine(" UNYO_KEY LIKE '%JokenNm' AND ")
             sb.AppendLine(" UNYO_KEY LIKE 'Joken%' AND ")
             sb.AppendLine(" UNYO_VAL = N'" & Replace(PI_JokenNm, "'", "''") & "' AND ")
-            sb.AppendLine(" PG_ID = 'LS03' AND ")
+            sb.AppendLine(" PG_ID = @PG_ID AND ")
             sb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
             sb.AppendLine("ORDER BY KEY_NM ")
 
             ds = New DataSet()
 
             'SQL発行
-            rc = gcnnMain.ExecuteAdapter(sb.ToString(), ds, "")
+            rc = gcnnMain.ExecuteAdapter(sb.ToString(), ds, "", New System.Data.SqlClient.SqlParameter("@PG_ID", gstrPgID))
 
             If rc < 0 Then
                 PO_ErrMsg = "条件存在チェックに失敗しました"
@@ -163,10 +163,10 @@ exit_function:
             ' "[_]" is a literal underscore in LIKE, so number 1 matches "Joken1_SelCol" but not
             ' "Joken12_SelCol".
             sb.AppendLine(" UNYO_KEY LIKE 'Joken" & intJokenNo & "[_]%' AND ")
-            sb.AppendLine(" PG_ID = 'LS03' AND ")
+            sb.AppendLine(" PG_ID = @PG_ID AND ")
             sb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
-            If gcnnMain.RunSql(sb.ToString) <> 0 Then
+            If gcnnMain.RunSql(sb.ToString, 0, New System.Data.SqlClient.SqlParameter("@PG_ID", gstrPgID)) <> 0 Then
                 PO_ErrMsg = "条件の削除に失敗しました。"
                 GoTo exit_function
             End If
@@ -206,12 +206,12 @@ exit_function:
             'SQL生成
             sb.AppendLine("SELECT UNYO_KEY FROM C15_UNYO WHERE ")
             sb.AppendLine(" KEY_NM = '条件名' AND ")
-            sb.AppendLine(" PG_ID = 'LS03' AND ")
+            sb.AppendLine(" PG_ID = @PG_ID AND ")
             sb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
             sb.AppendLine("ORDER BY KEY_NM ")
 
             'SQL発行
-            If gcnnMain.ExecuteAdapter(sb.ToString(), ds, "") < 0 Then
+            If gcnnMain.ExecuteAdapter(sb.ToString(), ds, "", New System.Data.SqlClient.SqlParameter("@PG_ID", gstrPgID)) < 0 Then
                 PO_ErrMsg = "運用設定マスタから条件名取得に失敗しました。"
                 GoTo exit_function
             End If
@@ -297,7 +297,7 @@ exit_function:
             'SQL生成
             SQLSb.AppendLine("SELECT UNYO_VAL FROM C15_UNYO WHERE ")
             SQLSb.AppendLine(" UNYO_KEY = 'ZenkaiJokenNm' AND ")
-            SQLSb.AppendLine(" PG_ID = 'LS03' AND ")
+            SQLSb.AppendLine(" PG_ID = @PG_ID AND ")
             ' The last selection is kept per user (TAN_CD), not only per company.
             SQLSb.AppendLine(" TAN_CD = '" & gstrInpMan & "' AND ")
             SQLSb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
@@ -306,7 +306,7 @@ exit_function:
             ds = New DataSet()
 
             'SQL発行
-            If gcnnMain.ExecuteAdapter(SQLSb.ToString(), ds, "") < 0 Then
+            If gcnnMain.ExecuteAdapter(SQLSb.ToString(), ds, "", New System.Data.SqlClient.SqlParameter("@PG_ID", gstrPgID)) < 0 Then
                 PO_ErrMsg = "運用設定マスタから前回選択条件名の取得に失敗しました。"
                 GoTo exit_function
             End If
@@ -341,7 +341,7 @@ exit_function:
                                   ByRef PO_ds As DataSet, _
                                   ByRef PO_ErrMsg As String) As Integer
 
-        ' Loads into PO_ds every row whose key starts with PI_Prefix for program 'LS03' and the
+        ' Loads into PO_ds every row whose key starts with PI_Prefix for the running program and the
         ' current company.
         Dim RtnCode As Integer = -255
         Dim sb As New System.Text.StringBuilder
@@ -350,10 +350,10 @@ exit_function:
             'SQL生成
             sb.AppendLine("SELECT * FROM C15_UNYO WHERE ")
             sb.AppendLine(" UNYO_KEY LIKE '" & Replace(PI_Prefix, "'", "''") & "%' AND ")
-            sb.AppendLine(" PG_ID = 'LS03' AND ")
+            sb.AppendLine(" PG_ID = @PG_ID AND ")
             sb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
-            Dim rc As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(sb.ToString(), PO_ds, "")
+            Dim rc As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(sb.ToString(), PO_ds, "", New System.Data.SqlClient.SqlParameter("@PG_ID", gstrPgID))
             If rc < 0 Then
                 PO_ErrMsg = "運用設定マスタから条件取得に失敗しました。"
                 GoTo exit_function
