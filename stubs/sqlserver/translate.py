@@ -248,7 +248,27 @@ def _rtrim_literal(e):
         e.set("this", e.this.rstrip(" "))
 
 
+def _like_brackets(node):
+    """LIKE 'Joken1[_]%': T-SQL's [...] is a character class, which PostgreSQL's LIKE takes literally;
+    SIMILAR TO has the same % _ and [...] (its other pattern characters are escaped)."""
+    pat = node.expression
+    if not (isinstance(pat, exp.Literal) and pat.is_string and "[" in pat.this):
+        return node
+    out, inside = [], False
+    for ch in pat.this:
+        if inside:
+            inside = ch != "]"
+        elif ch == "[":
+            inside = True
+        elif ch in "|*+?{}()\\":
+            ch = "\\" + ch
+        out.append(ch)
+    return exp.SimilarTo(this=node.this, expression=exp.Literal.string("".join(out)))
+
+
 def _transform(node):
+    if isinstance(node, exp.Like):
+        return _like_brackets(node)
     if isinstance(node, (exp.EQ, exp.NEQ)):
         _rtrim_literal(node.this)
         _rtrim_literal(node.expression)
