@@ -1,0 +1,107 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' 122 発注明細表（LS01）：詳細設定の条件を名前を付けて保存し、条件名の一覧から選び直し、削除すると、
+''' 運用設定（C15_UNYO）の条件の行がこのプログラムの ID（LS01）で書かれ、読まれ、消える。
+''' 画面は Main と同じく New PurchaseDetailForm で作って表示し、詳細設定（btnSyosai）と同じく画面の値を条件に写して
+''' New DetailEntryForm を開き、そのボタンの処理を呼ぶ（条件名の入力と確認には答える。表示が要る：xvfb-run）。
+''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。LS01 の保存条件の行は後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class LS01Tests
+    Inherits ProgramTestBase
+
+    Private Const C_NAME As String = "ZT条件"
+
+    Public Sub New()
+        MyBase.New("LS01", PI_PgNm:="発注明細表")
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LS01' AND UNYO_KEY LIKE 'Joken%'", 0, New SqlParameter("@kai", "0001"))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", "0001"))
+        Next
+    End Sub
+
+    ''' <summary>保存条件の条件名（PG_ID、条件名）</summary>
+    Private Shared Function SavedNames() As List(Of String)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT PG_ID, UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = '0001' AND UNYO_KEY LIKE 'Joken%JokenNm'", ds, "C15")
+        Return ds.Tables("C15").Rows.Cast(Of DataRow).Select(Function(r) r("PG_ID").ToString.Trim & ":" & r("UNYO_VAL").ToString).ToList()
+    End Function
+
+    ''' <summary>PI_Action の間に開いた入力欄（条件名）には PI_Text を入れて OK、メッセージボックスには「はい」で答え、文言を集める</summary>
+    Private Shared Function Answer(ByVal PI_Forms As Form(), ByVal PI_Text As String, ByVal PI_Action As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If PI_Forms.Contains(frm) OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                            If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
+                        Next
+                        Dim box As Form = frm
+                        Dim tb As TextBox = box.Controls.OfType(Of TextBox).FirstOrDefault()
+                        box.BeginInvoke(New Action(
+                            Sub()
+                                If tb IsNot Nothing Then
+                                    tb.Text = PI_Text
+                                    box.DialogResult = DialogResult.OK
+                                Else
+                                    box.DialogResult = DialogResult.Yes
+                                End If
+                            End Sub))
+                    Next
+                End Sub
+            t.Start()
+            PI_Action()
+        End Using
+        Return texts
+    End Function
+
+    <Fact>
+    Public Sub Dialog_SavesChoosesAndDeletesNamedCondition()
+        '122 の画面（同じ名前のクラスが 123 にもあるので、122 の exe から作る）
+        Dim asm As Assembly = Assembly.LoadFrom(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LS01Tests).Assembly.Location), "FkHb_LS01.exe"))
+        Dim f As Form = Nothing
+        WithMessages(Nothing, Sub() f = CType(Activator.CreateInstance(asm.GetType("MiteRio.PurchaseDetailForm")), Form), Sub(texts)
+                                                                                                                          End Sub)
+        Using f
+            f.Show()
+            Application.DoEvents()
+            '詳細設定：画面の値を条件に写して開く
+            Invoke(f, "SetJokenFromCtrl")
+            Using d As Form = CType(Activator.CreateInstance(asm.GetType("MiteRio.DetailEntryForm"), Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text), Form)
+                d.Show()
+                Application.DoEvents()
+                '名前を付けて保存
+                Answer({f, d}, C_NAME, Sub() Invoke(d, "btnHozonNamae_Click", Nothing, EventArgs.Empty))
+                Assert.Equal({"LS01:" & C_NAME}, SavedNames())
+
+                '条件名の一覧（このプログラムの保存条件）から選び直す
+                Dim names As New List(Of String)
+                Dim msg As String = ""
+                Assert.Equal(0, FK12_Joken.ReadJokenNm(names, msg))
+                Assert.Equal({C_NAME}, names)
+                Invoke(d, "JokenSelectChanged", C_NAME)
+                Assert.True(Ctl(Of Button)(d, "btnHozonSakujo").Enabled)
+
+                '削除
+                Answer({f, d}, "", Sub() Invoke(d, "btnHozonSakujo_Click", Nothing, EventArgs.Empty))
+                Assert.Empty(SavedNames())
+                Dim ds As New DataSet
+                FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_KEY FROM C15_UNYO WHERE KAISYA_CD = '0001' AND PG_ID = 'LS01' AND UNYO_KEY LIKE 'Joken%'", ds, "C15")
+                Assert.Equal(0, ds.Tables("C15").Rows.Count)
+            End Using
+        End Using
+    End Sub
+
+End Class
