@@ -277,14 +277,14 @@ Public Class FRM_M55_002
 
             typField.Initialize()
             typField.JpnColNm = "仕入先コード"
-            typField.SqlColNm = "TOKSK_CD"
+            typField.SqlColNm = "SIRSK_CD"
             typField.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typField.checked = False
             .Add(typField)
 
             typField.Initialize()
             typField.JpnColNm = "仕入先略名"
-            typField.SqlColNm = "TOKSK_RM"
+            typField.SqlColNm = "SIRSK_RM"
             typField.XlsDataType = MstDef.defMstListExcelFormat.xlText
             typField.checked = False
             .Add(typField)
