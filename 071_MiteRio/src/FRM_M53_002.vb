@@ -269,7 +269,7 @@ Public Class FRM_M53_002
 
             wKoumoku.Initialize()
             wKoumoku.JpnColNm = "最大在庫量"
-            wKoumoku.SqlColNm = "TEKISEI_ZAI"
+            wKoumoku.SqlColNm = "SAIDAI_ZAI"
             wKoumoku.XlsDataType = MstDef.defMstListExcelFormat.xlGeneral
             If FK01.gunyTANA_SUR_KBN = FKDef.genmTanaSurKbn.Jur Then
                 wKoumoku.SyosuKeta = FK01.gKetaJUR_SYOSU_DISP
