@@ -462,6 +462,30 @@ Partial Class FRM_F21_001
         '
         Me.btnF5.Text = "実行"
         '
+        'btnF6
+        '
+        Me.btnF6.Text = ""
+        '
+        'btnF7
+        '
+        Me.btnF7.Text = ""
+        '
+        'btnF8
+        '
+        Me.btnF8.Text = ""
+        '
+        'btnF9
+        '
+        Me.btnF9.Text = ""
+        '
+        'btnF10
+        '
+        Me.btnF10.Text = ""
+        '
+        'btnF11
+        '
+        Me.btnF11.Text = ""
+        '
         'lblFrmTitle
         '
         Me.lblFrmTitle.Text = "弥生仕訳作成"

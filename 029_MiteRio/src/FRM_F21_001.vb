@@ -48,6 +48,11 @@ Public Class FRM_F21_001
             Exit Sub
         End If
 
+        ' 実行（F5）と終了（F12）のほかは使わない
+        For Each idx As SyoriBtnIdxCom In New SyoriBtnIdxCom() {SyoriBtnIdxCom.F6, SyoriBtnIdxCom.F7, SyoriBtnIdxCom.F8, SyoriBtnIdxCom.F9, SyoriBtnIdxCom.F10, SyoriBtnIdxCom.F11}
+            SyoriBtnChg(idx, SyoriBtnState.OutOfUse)
+        Next
+
         ' 初期値：未転記分、伝票日付、全伝票種類を伝票転記、摘要はデータNo
         radOutKbn_Mi.Checked = True
         radOutKbn_Click(radOutKbn_Mi, EventArgs.Empty)
