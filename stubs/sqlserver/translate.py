@@ -249,7 +249,27 @@ def _rtrim_literal(e):
         e.set("this", e.this.rstrip(" "))
 
 
+def _like_brackets(node):
+    """LIKE 'Joken1[_]%': T-SQL's [...] is a character class, which PostgreSQL's LIKE takes literally;
+    SIMILAR TO has the same % _ and [...] (its other pattern characters are escaped)."""
+    pat = node.expression
+    if not (isinstance(pat, exp.Literal) and pat.is_string and "[" in pat.this):
+        return node
+    out, inside = [], False
+    for ch in pat.this:
+        if inside:
+            inside = ch != "]"
+        elif ch == "[":
+            inside = True
+        elif ch in "|*+?{}()\\":
+            ch = "\\" + ch
+        out.append(ch)
+    return exp.SimilarTo(this=node.this, expression=exp.Literal.string("".join(out)))
+
+
 def _transform(node):
+    if isinstance(node, exp.Like):
+        return _like_brackets(node)
     if isinstance(node, (exp.EQ, exp.NEQ)):
         _rtrim_literal(node.this)
         _rtrim_literal(node.expression)
@@ -713,6 +733,14 @@ def _insert(toks, info):
                        for t in toks[vi + 1:])
         return Stmt("dml", "INSERT INTO %s%s VALUES%s" % (qi(name), cols, vals), curcmd=0xC3)
     tree = _tsql_parse(_text(toks))
+    # INSERT ... SELECT '' AS col: SQL Server converts '' to the column's type (1900-01-01 for a date);
+    # typed as text it goes through the assignment casts of support.sql
+    sel = tree.expression if isinstance(tree, exp.Insert) else None
+    if isinstance(sel, exp.Select):
+        for e in sel.expressions:
+            lit = e.this if isinstance(e, exp.Alias) else e
+            if _is_empty_string(lit):
+                lit.replace(exp.Cast(this=lit.copy(), to=exp.DataType.build("TEXT")))
     return Stmt("dml", _pg(tree), curcmd=0xC3)
 
 
