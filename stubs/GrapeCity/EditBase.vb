@@ -149,14 +149,6 @@ Namespace GrapeCity.Win.Editors
         Protected Overrides Sub OnBorderStyleChanged(e As EventArgs)
             MyBase.OnBorderStyleChanged(e)
             KeepTextBesideButtons()
-        ''' <summary>Keeps the text clear of the side buttons docked at the right: Mono's TextBox draws right-aligned
-        ''' text up to its right edge, under them, unless its text document (field document) keeps a right margin
-        ''' (field right_margin) as wide as the buttons shown.</summary>
-        Friend Sub KeepTextClearOfSideButtons()
-                If b.Visible = ButtonVisibility.ShowAlways AndAlso b.ButtonControl IsNot Nothing Then w += b.ButtonControl.Width
-            Dim doc = GetType(TextBoxBase).GetField("document", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(Me)
-            Dim margin = doc?.GetType().GetField("right_margin", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
-            If margin IsNot Nothing Then margin.SetValue(doc, w)
         End Sub
 #End Region
 

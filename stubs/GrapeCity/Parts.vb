@@ -54,7 +54,6 @@ Namespace GrapeCity.Win.Editors
                 _visible = value
                 If ButtonControl IsNot Nothing Then ButtonControl.Visible = (value = ButtonVisibility.ShowAlways)
                 Owner?.KeepTextBesideButtons()
-                If Owner IsNot Nothing Then Owner.KeepTextClearOfSideButtons()
             End Set
         End Property
 
@@ -88,16 +87,13 @@ Namespace GrapeCity.Win.Editors
             ButtonControl.Enabled = _enabled
             If Not owner.Controls.Contains(ButtonControl) Then owner.Controls.Add(ButtonControl)
             owner.KeepTextBesideButtons()
-            owner.KeepTextClearOfSideButtons()
         End Sub
 
         Friend Sub Detach()
             Dim was = Owner
             If Owner IsNot Nothing AndAlso ButtonControl IsNot Nothing Then Owner.Controls.Remove(ButtonControl)
-            Dim wasOwner = Owner
             Owner = Nothing
             was?.KeepTextBesideButtons()
-            If wasOwner IsNot Nothing Then wasOwner.KeepTextClearOfSideButtons()
         End Sub
     End Class
 

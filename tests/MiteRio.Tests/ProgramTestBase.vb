@@ -136,7 +136,6 @@ Public MustInherit Class ProgramTestBase
 
     ''' <summary>
     ''' PI_Action を実行して PI_Wait（集めた文言を受け取り、画面の処理が終わるまでメッセージを回す）が戻るまで、
-    ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer を渡せば、閉じずにその答えで閉じる：確認に「はい」と答えるなど）
     ''' 開いたメッセージボックスの文言を集めて閉じる（PI_Answer があればそれで答える）
     ''' </summary>
     Protected Shared Function WithMessages(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Wait As Action(Of List(Of String)),
@@ -153,13 +152,12 @@ Public MustInherit Class ProgramTestBase
                         For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
                             If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
                         Next
+                        '確認（はい／いいえ）には PI_Answer で答える（None なら閉じる）
                         If PI_Answer = DialogResult.None Then
                             frm.BeginInvoke(New Action(AddressOf frm.Close))
                         Else
                             Dim box As Form = frm
                             frm.BeginInvoke(New Action(Sub() box.DialogResult = PI_Answer))
-                        '確認（はい／いいえ）には PI_Answer で答える（None なら閉じる）
-                            frm.BeginInvoke(New Action(Sub() frm.DialogResult = PI_Answer))
                         End If
                     Next
                 End Sub
