@@ -233,7 +233,7 @@ Namespace FarPoint.Win.Spread
 
         Friend Function FindNamedStyle(name As String) As NamedStyle
             If String.IsNullOrEmpty(name) Then Return Nothing
-            Dim s = NamedStyles.Find(name)
+            Dim s = mNamedStyles.Find(name)
             If s Is Nothing AndAlso mOwner IsNot Nothing Then s = mOwner.NamedStyles.Find(name)
             Return s
         End Function
@@ -342,7 +342,16 @@ Namespace FarPoint.Win.Spread
         Public ReadOnly Property SheetCornerStyle As New NamedStyle()
         Public ReadOnly Property FilterBarHeaderStyle As New NamedStyle()
         Public ReadOnly Property ColumnFooterSheetCornerStyle As New NamedStyle()
-        Public Property NamedStyles As New NamedStyleCollection()
+        Private mNamedStyles As New NamedStyleCollection()
+        ''' <summary>A sheet in a grid finds the named styles of its grid, as Spread does.</summary>
+        Public Property NamedStyles As NamedStyleCollection
+            Get
+                Return If(mOwner IsNot Nothing, mOwner.NamedStyles, mNamedStyles)
+            End Get
+            Set(v As NamedStyleCollection)
+                mNamedStyles = v
+            End Set
+        End Property
 
         Public Property RowCount As Integer
             Get
