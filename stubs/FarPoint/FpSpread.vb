@@ -214,8 +214,9 @@ Namespace FarPoint.Win.Spread
             SetLeft(column, False)
         End Sub
 
-        Public Sub SetViewportLeftColumn(rowViewportIndex As Integer, columnViewportIndex As Integer, column As Integer)
-            SetLeft(column, False)
+        ''' <summary>The designer's form: the left column of a sheet's view (the first argument is the sheet).</summary>
+        Public Sub SetViewportLeftColumn(sheetIndex As Integer, columnViewportIndex As Integer, column As Integer)
+            If sheetIndex = ActiveSheetIndex Then SetLeft(column, False)
         End Sub
 
         Public Sub SetViewportTopRow(rowViewportIndex As Integer, row As Integer)
