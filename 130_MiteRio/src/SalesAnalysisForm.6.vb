@@ -392,7 +392,7 @@ Partial Public Class SalesAnalysisForm
             'グラフシート出力作成
             sheetChart = mep.Workbook.Worksheets.Add("グラフ")
 
-            Dim imgChart1 As System.Drawing.Image = System.Drawing.Image.FromFile(gstrMyTmpDirNm & "\chartMain.JPG")
+            Dim imgChart1 As System.Drawing.Image = System.Drawing.Image.FromFile(IO.Path.Combine(gstrMyTmpDirNm, "chartMain.JPG"))
             ' Drawings
             Dim pictureChart1 As OfficeOpenXml.Drawing.ExcelPicture = sheetChart.Drawings.AddPicture("chartMain", imgChart1)
             pictureChart1.SetPosition(0, 0, 0, 0)
@@ -405,7 +405,7 @@ Partial Public Class SalesAnalysisForm
             Dim sheetShare As OfficeOpenXml.ExcelWorksheet
             'グラフシート出力作成
             sheetShare = mep.Workbook.Worksheets.Add("シェア")
-            Dim imgChart3 As System.Drawing.Image = System.Drawing.Image.FromFile(gstrMyTmpDirNm & "\chrtShare.JPG")
+            Dim imgChart3 As System.Drawing.Image = System.Drawing.Image.FromFile(IO.Path.Combine(gstrMyTmpDirNm, "chrtShare.JPG"))
             ' Drawings
             Dim pictureChart3 As OfficeOpenXml.Drawing.ExcelPicture = sheetShare.Drawings.AddPicture("chrtShare", imgChart3)
             pictureChart3.SetPosition(0, 0, 0, 0)

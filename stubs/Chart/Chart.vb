@@ -116,7 +116,11 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Using g As Graphics = Graphics.FromImage(bmp)
                     DrawChart(g, New Rectangle(0, 0, w, h))
                 End Using
-                bmp.Save(imageFileName, ImageFormat.Jpeg)
+                ' Through a managed stream, so that the file lands where the name says as the program's
+                ' other file access reaches it (MONO_IOMAP maps its backslashes; GDI+'s own open does not).
+                Using fs As New IO.FileStream(imageFileName, IO.FileMode.Create)
+                    bmp.Save(fs, ImageFormat.Jpeg)
+                End Using
             End Using
         End Sub
 
