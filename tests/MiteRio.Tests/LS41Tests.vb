@@ -1,12 +1,14 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
+Imports System.Reflection
 Imports FarPoint.Win.Spread
 Imports Xunit
 
 ''' <summary>
 ''' 012 仕入分析表（LS41）：推移表は期間の欄を年・月にして、その月ごとの仕入実績を仕入先別に出す。
 ''' 画面は Main と同じく New FRM_LS41_001 で作って表示し、帳票種別を推移表にして集計（F1）の処理を呼ぶ（表示が要る：xvfb-run）。
+''' 順位表は先頭4列を固定して規格の列（3）を隠し、金額以降の列が固定列の後ろにそれぞれの見出しの下で並ぶ。
 ''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。仕入先 ZT41 と計上済みの仕入（2026年11月度、5,000円）を入れ、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -60,6 +62,47 @@ Public Class LS41Tests
             Dim c As Integer = col("2026年11月度")
             Assert.Equal(5000D, SpdComm.GetCellValue_Decimal(sh, r + 1, c))
             Assert.Equal(0D, SpdComm.GetCellValue_Decimal(sh, r + 1, c - 1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Juni_FrozenColumnHidden_AmountColumnsFollowUnderTheirHeaders()
+        Dim dt As New DataTable
+        For Each nm As String In New String() {"JUNI", "GRP_CD", "GRP_RM", "KIKAKU", "KOUMOKU_SEL", "KOUSEIHI", "RUIKEIHI", "NOBIRITU", "KOUMOKU_ZEN", "KOUMOKU_HOJO"}
+            dt.Columns.Add(nm)
+        Next
+        dt.Rows.Add(1, "S01", "仕入先1", "", 1000, "60.0", "60.0", "110.0", 900, 0)
+        dt.Rows.Add(2, "S02", "仕入先2", "", 700, "40.0", "100.0", "90.0", 800, 0)
+        dt.Rows.Add("", "", "合計", "", 1700, "", "", "", 1700, 0)
+        Dim ds As New DataSet
+        ds.Tables.Add(dt)
+
+        Using f As New FRM_LS41_001()
+            f.Show()
+            Application.DoEvents()
+            '集計条件は既定のまま：仕入先（0）・金額（0）
+            f.GetType().GetField("m_ds", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(f, ds)
+            Invoke(f, "ShowData_Juni")
+            Application.DoEvents()
+
+            Dim spd As FpSpread = Ctl(Of FpSpread)(f, "spdMain")
+            Dim sh As SheetView = spd.ActiveSheet
+            Assert.False(sh.Columns(3).Visible)
+            Assert.Equal("仕入金額", sh.ColumnHeader.Cells(0, 4).Text)
+            '固定列（順位・コード・略名）の後ろに金額の列が続く
+            Dim prev As Rectangle = SpdComm.GetCellRectangle(spd, sh, 0, 2)
+            Assert.False(prev.IsEmpty)
+            Dim first As Rectangle = SpdComm.GetCellRectangle(spd, sh, 0, 4)
+            Assert.False(first.IsEmpty)
+            Assert.Equal(prev.Right, first.Left)
+            Assert.Equal(1000D, CDec(sh.Cells(0, 4).Value))
+            '最後に見せる列（前年）まで横に送れ、固定列はそのまま
+            sh.SetActiveCell(0, 8)
+            spd.ShowActiveCell(VerticalPosition.Nearest, HorizontalPosition.Nearest)
+            Dim last As Rectangle = SpdComm.GetCellRectangle(spd, sh, 0, 8)
+            Assert.False(last.IsEmpty)
+            Assert.True(last.Left >= SpdComm.GetCellRectangle(spd, sh, 0, 2).Right)
+            f.Close()
         End Using
     End Sub
 
