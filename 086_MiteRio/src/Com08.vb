@@ -671,11 +671,14 @@ Public Module Com08
 
     ''' <summary>
     ''' 保存したファイルを関連付けられたプログラムで開く。Mono の Process.Start はファイルそのものを
-    ''' 実行しようとするので、Unix では xdg-open に渡す（パスの \ は / にして）。
+    ''' 実行しようとするので、Unix では xdg-open に渡す（パスの \ は / にして）。ファイル名は UTF-8 なので、
+    ''' xdg-open と開くプログラムはプログラムの Shift_JIS でなく UTF-8 のロケールで動かす。
     ''' </summary>
     Public Sub COM08_OpenFile(ByVal PI_FilePath As String)
         If Environment.OSVersion.Platform = PlatformID.Unix Then
-            System.Diagnostics.Process.Start("xdg-open", """" & PI_FilePath.Replace("\"c, "/"c) & """")
+            Dim psi As New ProcessStartInfo("xdg-open", """" & PI_FilePath.Replace("\"c, "/"c) & """") With {.UseShellExecute = False}
+            psi.EnvironmentVariables("LANG") = "C.UTF-8"
+            System.Diagnostics.Process.Start(psi)
         Else
             System.Diagnostics.Process.Start(PI_FilePath)
         End If
