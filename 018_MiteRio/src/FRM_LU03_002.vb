@@ -29,7 +29,7 @@ Partial Public Class FRM_LU03_002
             cboJoken.SelectedIndex = 0
 
             GetSyosaiJoken()
-            SetHozonBtn()
+            SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
             Me.ActiveControl = cboJoken
 
         Catch ex As Exception
@@ -316,120 +316,26 @@ Partial Public Class FRM_LU03_002
     End Sub
 
 #Region "条件の保存・削除"
-    ''' <summary>既定の条件は名前を付けて保存だけ、保存した条件は上書保存・削除もできる</summary>
-    Private Sub SetHozonBtn()
-        Dim blnUser As Boolean = Not FK12_Joken.CheckIsDefaultJoken(cboJoken.SelectedItem.Text, m_defaultJoken)
-        btnHozonUwagaki.Enabled = blnUser
-        btnHozonSakujo.Enabled = blnUser
-    End Sub
-
-    ''' <summary>画面の条件を PI_JokenNm の名前で運用設定マスタへ保存する</summary>
-    Private Function UpdateJokenDB(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
-        Dim blnTran As Boolean = False
-        Dim intRtn As Integer = -255
-
-        Try
-            SetSyosaiJoken()
-            If gcnnMain.BeginTrans <> 0 Then
-                PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                Exit Try
-            End If
-            blnTran = True
-
-            If SaveUserJoken(PI_JokenNm, m_Joken, PO_ErrMsg) < 0 Then Exit Try
-
-            gcnnMain.Commit()
-            blnTran = False
-            intRtn = 0
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-        Finally
-            If blnTran Then gcnnMain.RollBack()
-        End Try
-
-        Return intRtn
+    ''' <summary>画面の条件を m_Joken に移し、その名前で保存する</summary>
+    Private Function SaveJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        SetSyosaiJoken()
+        Return SaveUserJoken(PI_JokenNm, m_Joken, PO_ErrMsg)
     End Function
 
-    '名前を付けて保存
-    Private Sub btnHozonNamae_Click(sender As Object, e As EventArgs) Handles btnHozonNamae.Click
-        Dim strMsg As String = ""
-        Try
-            Dim lstNm As New List(Of String)
-            If FK12_Joken.ReadJokenNm(lstNm, strMsg) < 0 Then Exit Try
-            If lstNm.Count >= 20 Then
-                MessageBox.Show("ユーザが登録できる条件は" & 20 & "個までです", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                Exit Try
-            End If
+    ''' <summary>既定の条件を m_Joken に読んで画面に出す</summary>
+    Private Function LoadDefaultJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        If SetDefaultJoken(PI_JokenNm, PO_ErrMsg) < 0 Then Return -255
+        GetSyosaiJoken()
+        Return 0
+    End Function
 
-            '条件名入力（キャンセル・空欄は保存しない）
-            Dim strNm As String = Microsoft.VisualBasic.Left(Trim(InputBox("条件名を入力してください（２０文字まで）", "条件保存", cboJoken.SelectedItem.Text)), 20)
-            If strNm = "" Then Exit Try
-
-            Dim intNo As Integer
-            Dim intRtn As Integer = FK12_Joken.GetJokenNo(strNm, intNo, strMsg)
-            If intRtn < 0 Then Exit Try
-            If intRtn <> 15 Then
-                MessageBox.Show("同じ条件名が既に登録されています", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                Exit Try
-            End If
-            If m_defaultJoken.Contains(strNm) Then
-                MessageBox.Show("同じ条件名で登録はできません", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                Exit Try
-            End If
-
-            cboJoken.Items.Clear()
-            cboJoken.AddList(strNm, "")
-            cboJoken.SelectedIndex = 0
-
-            FK01_WriteOpeLog("条件保存", strNm)
-            If UpdateJokenDB(strNm, strMsg) < 0 Then Exit Try
-            SetHozonBtn()
-
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            strMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-        Finally
-            If strMsg <> "" Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        End Try
-    End Sub
-
-    '上書保存
-    Private Sub btnHozonUwagaki_Click(sender As Object, e As EventArgs) Handles btnHozonUwagaki.Click
-        Dim strMsg As String = ""
-        Try
-            FK01_WriteOpeLog("条件上書", cboJoken.SelectedItem.Text)
-            UpdateJokenDB(cboJoken.SelectedItem.Text, strMsg)
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            strMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-        Finally
-            If strMsg <> "" Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        End Try
-    End Sub
-
-    '削除（削除後は最初の既定の条件）
-    Private Sub btnHozonSakujo_Click(sender As Object, e As EventArgs) Handles btnHozonSakujo.Click
-        Dim strMsg As String = ""
-        Try
-            If MessageBox.Show("選択中の帳票種類を削除してもよろしいですか", C_MSGBOX_TITLE, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Try
-
-            FK01_WriteOpeLog("条件削除", cboJoken.SelectedItem.Text)
-            If FK12_Joken.DeleteJokenFromDB(cboJoken.SelectedItem.Text, strMsg) < 0 Then Exit Try
-
-            cboJoken.Items.Clear()
-            cboJoken.AddList(m_defaultJoken(0), "")
-            cboJoken.SelectedIndex = 0
-            If SetDefaultJoken(m_defaultJoken(0), strMsg) < 0 Then Exit Try
-            GetSyosaiJoken()
-            SetHozonBtn()
-
-        Catch ex As Exception
-            Dim st As StackFrame = New StackTrace().GetFrame(0)
-            strMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
-        Finally
-            If strMsg <> "" Then MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        End Try
+    Private Sub btnHozon_Click(sender As Object, e As EventArgs) Handles btnHozonNamae.Click, btnHozonUwagaki.Click, btnHozonSakujo.Click
+        Select Case True
+            Case sender Is btnHozonNamae : HozonNamae(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf SaveJoken)
+            Case sender Is btnHozonUwagaki : HozonUwagaki(C_MSGBOX_TITLE, cboJoken, AddressOf SaveJoken)
+            Case Else : HozonSakujo(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf LoadDefaultJoken)
+        End Select
+        SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
     End Sub
 #End Region
 
