@@ -188,9 +188,10 @@ Partial Public Class FRM_DR21_001
 
 
             ' ZEI_Denpyo must be set before GokeiKin below, because GokeiKin reads it. Line tax
-            ' counts as slip tax only for DenMeisaiSoto; every other method gives 0.
+            ' counts as slip tax for DenSoto and DenMeisaiSoto, as in the history read; every other
+            ' method gives 0.
             Select Case P_OneHd.TAX_PROC_FL 'select開始
-                Case FKDef.genmTaxProcFl.DenMeisaiSoto
+                Case FKDef.genmTaxProcFl.DenSoto, FKDef.genmTaxProcFl.DenMeisaiSoto
                     P_OneHd.ZEI_Denpyo = P_OneHd.ZEI_Sum
 
                 Case Else

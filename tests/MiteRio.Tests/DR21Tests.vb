@@ -1,0 +1,69 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports Xunit
+
+''' <summary>
+''' 024 発注参照（DR21）：データNoで開いた伝票毎外税の発注は、外税計に明細の税の合計を、合計にその税込みの金額を出す（D21 の保存どおり）。
+''' 画面は Main と同じく起動引数（呼出し元・データNo）を入れて New FRM_DR21_001 で作って表示する（表示が要る：xvfb-run）。
+''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。仕入先 ZT24 と発注（データNo 990024）を入れ、後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class DR21Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_SIR As String = "ZT24"
+    Private Const C_HDATA_NO As Integer = 990024
+
+    Public Sub New()
+        MyBase.New("DR21", C_KAI)
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        For Each tbl As String In New String() {"D22_HTU_BD", "D21_HTU_HD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND HDATA_NO = @no", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_HDATA_NO))
+        Next
+        FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub QuickDisplay_SlipTaxOrder_ShowsTaxAndTotalWithTax()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, SIME_YMD1, OYA_FL, GENKAKE_FL, TAX_PROC_FL, TUKA_CD, SIRSK_SYUBETU, SHA_FL, FB_TESURYO, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @cd, @cd, 1, 99, 1, 1, 1, 'JPY', '0', '0', '0', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))))
+        '伝票毎外税（TAX_PROC_FL 1）の発注：金額 5,300、税 530
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, SIRSK_CD, GENKAKE_FL, TAX_PROC_FL, DEN_YMD, NOUKI_YMD, TAN_CD, TUKA_CD, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @no, '   990024', @cd, 1, 1, '20261201', '20261210', '9999', 'JPY', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_HDATA_NO), New SqlParameter("@cd", C_SIR))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, SUR, TANKA, KIN, ZEIOFF, ZEI, KAZEI_CD, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @no, 1, 1, '210', 'ZT24H', 10, 530, 5300, 5300, 530, 'Q2', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_HDATA_NO))))
+
+        Dim saved As String() = FK01.gstrAddParam
+        Try
+            FK01.gstrAddParam = New String() {"", "0", CStr(C_HDATA_NO)}
+            Dim f As FRM_DR21_001 = Nothing
+            Dim msgs As List(Of String) = WithMessages(Nothing, Sub()
+                                                                    f = New FRM_DR21_001()
+                                                                    f.Show()
+                                                                    Application.DoEvents()
+                                                                End Sub, Sub(texts)
+                                                                         End Sub)
+            Using f
+                Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m)))
+                Assert.Equal("530", Ctl(Of Label)(f, "lblZeiSum").Text.Trim)
+                Assert.Equal("5,830", Ctl(Of Label)(f, "lblGokeiKin").Text.Trim)
+            End Using
+        Finally
+            FK01.gstrAddParam = saved
+        End Try
+    End Sub
+
+End Class
