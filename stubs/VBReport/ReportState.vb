@@ -182,10 +182,14 @@ Namespace AdvanceSoftware.VBReport
         ''' <summary>出力シートだけを残したブックをドキュメントにする。</summary>
         Friend Function Finish() As Document
             If Design IsNot Nothing Then EndPage()
-            If m_outputs.Count = 0 Then Throw New InvalidOperationException("出力したページがありません: " & Title)
             For Each name As String In m_designNames
                 Package.Workbook.Worksheets.Delete(name)
             Next
+            ' ページを出さなかった帳票はページのないドキュメントになる（表示・印刷するものがない。ブックには空のシートを 1 枚置く）
+            If m_outputs.Count = 0 Then
+                Package.Workbook.Worksheets.Add("Sheet1")
+                Return New Document(Title, Package.GetAsByteArray(), New List(Of PageInfo))
+            End If
             Dim used As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             Dim pages As New List(Of PageInfo)
             For Each o As OutputSheet In m_outputs
