@@ -9,11 +9,6 @@ Imports FarPoint.Win.Spread
 Partial Public Class FRM_LU01_001
     Inherits JokenListFormBase
 
-    ''' <summary>既定の条件名</summary>
-    Private ReadOnly m_defaultJoken() As String = {C_DEFAULT_JOKEN_TOK, C_DEFAULT_JOKEN_HIN, C_DEFAULT_JOKEN_TAN, C_DEFAULT_JOKEN_DAY}
-
-    Private m_JokenChanging As Boolean
-
     Public Sub New()
 
         InitializeComponent()
@@ -26,15 +21,8 @@ Partial Public Class FRM_LU01_001
             txtDenYmdFr.Text = Now.ToString("yyyyMM", Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
             txtDenYmdTo.Text = Com06_99toDD(Now.ToString("yyyyMM", Globalization.DateTimeFormatInfo.InvariantInfo) & "99")
 
-            m_JokenChanging = True
-            cboJoken.Items.Clear()
-            For Each nm As String In m_defaultJoken
-                cboJoken.AddList(nm, nm)
-            Next
-            cboJoken.SelectedIndex = 0
-            m_JokenChanging = False
-            SetDefaultJoken(m_defaultJoken(0))
-            SetCtrlFromJoken()
+            SetJokenSource(cboJoken, m_defaultJoken, AddressOf MDL_LU01_001.SetDefaultJoken, AddressOf MDL_LU01_001.SetUserJoken)
+            JokenSelectChanged(m_defaultJoken(0))
 
             SubChangeMode(False)
 
@@ -59,14 +47,10 @@ Partial Public Class FRM_LU01_001
         End Set
     End Property
 
-    ''' <summary>条件名を切り替えると、その既定の並べ替え・合計表示にする</summary>
-    Private Sub cboJoken_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboJoken.SelectedIndexChanged
-        If m_JokenChanging OrElse cboJoken.SelectedItem Is Nothing Then Exit Sub
+    ''' <summary>条件名は選択画面（既定の条件と保存した条件）から選ぶ</summary>
+    Private Sub cboJoken_DropDownOpening(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         SetJokenFromCtrl()
-        SetDefaultJoken(CStr(cboJoken.SelectedItem.Tag))
-        SetCtrlFromJoken()
-        spdMain.ActiveSheet.RowCount = 0
-        SubChangeMode(False)
+        OpenJokenSelect(e)
     End Sub
 
     Protected Overrides Sub SetCtrlFromJoken()
@@ -81,7 +65,7 @@ Partial Public Class FRM_LU01_001
     End Sub
 
     Private Sub btnSyosai_Click(sender As Object, e As EventArgs) Handles btnSyosai.Click
-        OpenSyosai(Function() New FRM_LU01_002(m_Joken.JokenNm), Nothing)
+        OpenSyosai(Function() New FRM_LU01_002(cboJoken.SelectedItem.Text), Function() m_Joken.JokenNm)
     End Sub
 
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click

@@ -29,6 +29,7 @@ Partial Public Class FRM_LU01_002
             cboJoken.SelectedIndex = 0
 
             GetSyosaiJoken()
+            SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
             Me.ActiveControl = cboJoken
 
         Catch ex As Exception
@@ -305,5 +306,29 @@ Partial Public Class FRM_LU01_002
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
         Me.Close()
     End Sub
+
+#Region "条件の保存・削除"
+    ''' <summary>画面の条件を m_Joken に移し、その名前で保存する</summary>
+    Private Function SaveJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        SetSyosaiJoken()
+        Return SaveUserJoken(PI_JokenNm, m_Joken, PO_ErrMsg)
+    End Function
+
+    ''' <summary>既定の条件を m_Joken に読んで画面に出す</summary>
+    Private Function LoadDefaultJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        If SetDefaultJoken(PI_JokenNm, PO_ErrMsg) < 0 Then Return -255
+        GetSyosaiJoken()
+        Return 0
+    End Function
+
+    Private Sub btnHozon_Click(sender As Object, e As EventArgs) Handles btnHozonNamae.Click, btnHozonUwagaki.Click, btnHozonSakujo.Click
+        Select Case True
+            Case sender Is btnHozonNamae : HozonNamae(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf SaveJoken)
+            Case sender Is btnHozonUwagaki : HozonUwagaki(C_MSGBOX_TITLE, cboJoken, AddressOf SaveJoken)
+            Case Else : HozonSakujo(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf LoadDefaultJoken)
+        End Select
+        SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
+    End Sub
+#End Region
 
 End Class

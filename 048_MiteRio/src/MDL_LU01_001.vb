@@ -307,6 +307,124 @@ Module MDL_LU01_001
         Return 0
     End Function
 
+#Region "ユーザー条件の保存・復元"
+    ''' <summary>既定の条件を m_Joken に（JokenListFormBase・詳細設定の条件の読み方の形）</summary>
+    Public Function SetDefaultJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        PO_ErrMsg = ""
+        SetDefaultJoken(PI_JokenNm)
+        Return 0
+    End Function
+
+    ''' <summary>条件の項目ごとのキー（配列は添え字を付ける）と値</summary>
+    Private Iterator Function JokenItems(ByVal PI_Joken As Joken) As IEnumerable(Of KeyValuePair(Of String, Object))
+        For Each fi As Reflection.FieldInfo In GetType(Joken).GetFields()
+            Dim v As Object = fi.GetValue(PI_Joken)
+            If fi.FieldType.IsArray Then
+                Dim arr As Array = CType(v, Array)
+                For i As Integer = 0 To arr.Length - 1
+                    Yield New KeyValuePair(Of String, Object)(fi.Name & i, arr.GetValue(i))
+                Next
+            Else
+                Yield New KeyValuePair(Of String, Object)(fi.Name, v)
+            End If
+        Next
+    End Function
+
+    ''' <summary>運用設定に書く値（空・チェックは 1/0・数値は区切りなし）</summary>
+    Private Function JokenText(ByVal PI_Val As Object) As String
+        If PI_Val Is Nothing Then Return ""
+        If TypeOf PI_Val Is Boolean Then Return If(CBool(PI_Val), "1", "0")
+        If TypeOf PI_Val Is [Enum] Then Return CInt(PI_Val).ToString
+        Return Convert.ToString(PI_Val, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>運用設定の値を条件の項目の型に</summary>
+    Private Function JokenValue(ByVal PI_Text As String, ByVal PI_Type As Type) As Object
+        Dim t As Type = If(Nullable.GetUnderlyingType(PI_Type), PI_Type)
+        If t Is GetType(String) Then Return PI_Text
+        If t Is GetType(Boolean) Then Return PI_Text = "1"
+        If PI_Text = "" Then Return If(t Is PI_Type, Activator.CreateInstance(t), Nothing)
+        If t.IsEnum Then Return [Enum].ToObject(t, CInt(PI_Text))
+        Return Convert.ChangeType(PI_Text, t, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' 条件 PI_Joken を PI_JokenNm の名前で運用設定マスタ（C15_UNYO、この PG の ID）に項目ごとに 1 行ずつ保存する
+    ''' （キーは Joken&lt;条件番号&gt;_&lt;項目&gt;）。呼び出し側のトランザクションの中で呼ぶ。0 = 正常、-255 = 異常（PO_ErrMsg）
+    ''' </summary>
+    Public Function SaveUserJoken(ByRef PI_JokenNm As String, ByRef PI_Joken As Joken, ByRef PO_ErrMsg As String) As Integer
+        Dim intRtn As Integer = -255
+        Try
+            PO_ErrMsg = ""
+            Dim intNo As Integer
+            Dim intRet As Integer = FK12_Joken.GetJokenNo(PI_JokenNm, intNo, PO_ErrMsg)
+            If intRet < 0 Then Exit Try
+            If intRet = 15 AndAlso FK12_Joken.GetNewJokenNo(intNo, PO_ErrMsg) < 0 Then Exit Try
+
+            PI_Joken.JokenNm = PI_JokenNm
+            Dim strNow As String = gcnnMain.GetSvrTime
+            For Each item As KeyValuePair(Of String, Object) In JokenItems(PI_Joken)
+                Dim prms() As SqlParameter = {New SqlParameter("@KAI", gstrKaiCd), New SqlParameter("@PG", gstrPgID),
+                                              New SqlParameter("@KEY", "Joken" & intNo & "_" & item.Key),
+                                              New SqlParameter("@NM", If(item.Key = "JokenNm", "条件名", item.Key)),
+                                              New SqlParameter("@VAL", JokenText(item.Value)), New SqlParameter("@YMD", strNow),
+                                              New SqlParameter("@INP", gstrInpMan)}
+                If gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @KAI AND PG_ID = @PG AND TAN_CD = '' AND UNYO_KEY = @KEY", 0, prms) <> Com01Def.Com01Err.Ok _
+                    OrElse gcnnMain.RunSql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, UNYO_VAL, TRK_YMD, MNT_YMD, INPMAN)" &
+                                           " VALUES (@KAI, @PG, '', @KEY, @NM, @VAL, @YMD, @YMD, @INP)", 0, prms) <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "運用設定マスタの更新に失敗しました。"
+                    Exit Try
+                End If
+            Next
+            intRtn = 0
+        Catch ex As Exception
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
+        End Try
+        Return intRtn
+    End Function
+
+    ''' <summary>保存した条件 PI_JokenNm を m_Joken に読む。0 = 正常、-255 = 異常（PO_ErrMsg、削除された条件も）</summary>
+    Public Function SetUserJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        Dim intRtn As Integer = -255
+        Try
+            PO_ErrMsg = ""
+            Dim intNo As Integer
+            Dim intRet As Integer = FK12_Joken.GetJokenNo(PI_JokenNm, intNo, PO_ErrMsg)
+            If intRet < 0 Then Exit Try
+            If intRet = 15 Then
+                PO_ErrMsg = "指定した条件は削除されています"
+                Exit Try
+            End If
+            Dim strHead As String = "Joken" & intNo & "_"
+            Dim ds As New DataSet
+            If FK12_Joken.ReadUserJoken(strHead, ds, PO_ErrMsg) <> 0 Then Exit Try
+            Dim vals As New Dictionary(Of String, String)
+            For Each dr As DataRow In ds.Tables(0).Rows
+                vals(dr("UNYO_KEY").ToString.Trim) = dr("UNYO_VAL").ToString
+            Next
+
+            Dim jk As New Joken
+            For Each fi As Reflection.FieldInfo In GetType(Joken).GetFields()
+                If fi.FieldType.IsArray Then
+                    Dim arr As Array = CType(fi.GetValue(jk), Array)
+                    For i As Integer = 0 To arr.Length - 1
+                        If vals.ContainsKey(strHead & fi.Name & i) Then arr.SetValue(JokenValue(vals(strHead & fi.Name & i), fi.FieldType.GetElementType()), i)
+                    Next
+                ElseIf vals.ContainsKey(strHead & fi.Name) Then
+                    fi.SetValue(jk, JokenValue(vals(strHead & fi.Name), fi.FieldType))
+                End If
+            Next
+            m_Joken = jk
+            intRtn = 0
+        Catch ex As Exception
+            Dim sf As StackFrame = New StackTrace().GetFrame(0)
+            PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
+        End Try
+        Return intRtn
+    End Function
+#End Region
+
     Private Function IntOrNothing(ByVal PI_Val As String) As Object
         If Trim(PI_Val) = "" Then Return Nothing
         Return CInt(PI_Val)

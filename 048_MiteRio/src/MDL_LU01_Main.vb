@@ -10,6 +10,8 @@ Module MDL_LU01_Main
 
     Private m_mutex As Threading.Mutex
     Public m_Joken As MDL_LU01_001.Joken
+    ''' <summary>既定の条件名（条件名の選択画面と詳細設定が見る）</summary>
+    Public ReadOnly m_defaultJoken As New List(Of String) From {C_DEFAULT_JOKEN_TOK, C_DEFAULT_JOKEN_HIN, C_DEFAULT_JOKEN_TAN, C_DEFAULT_JOKEN_DAY}
     Public m_frmSyori As FRM_COM09_001 = Nothing
 
     ''' <summary>VB標準 Mainルーチン</summary>

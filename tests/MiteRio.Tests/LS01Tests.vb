@@ -35,38 +35,6 @@ Public Class LS01Tests
         Return ds.Tables("C15").Rows.Cast(Of DataRow).Select(Function(r) r("PG_ID").ToString.Trim & ":" & r("UNYO_VAL").ToString).ToList()
     End Function
 
-    ''' <summary>PI_Action の間に開いた入力欄（条件名）には PI_Text を入れて OK、メッセージボックスには「はい」で答え、文言を集める</summary>
-    Private Shared Function Answer(ByVal PI_Forms As Form(), ByVal PI_Text As String, ByVal PI_Action As Action) As List(Of String)
-        Dim texts As New List(Of String)
-        Dim handled As New HashSet(Of Form)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If PI_Forms.Contains(frm) OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
-                        handled.Add(frm)
-                        For Each fi As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
-                            If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(frm)))
-                        Next
-                        Dim box As Form = frm
-                        Dim tb As TextBox = box.Controls.OfType(Of TextBox).FirstOrDefault()
-                        box.BeginInvoke(New Action(
-                            Sub()
-                                If tb IsNot Nothing Then
-                                    tb.Text = PI_Text
-                                    box.DialogResult = DialogResult.OK
-                                Else
-                                    box.DialogResult = DialogResult.Yes
-                                End If
-                            End Sub))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-        End Using
-        Return texts
-    End Function
-
     <Fact>
     Public Sub Dialog_SavesChoosesAndDeletesNamedCondition()
         '122 の画面（同じ名前のクラスが 123 にもあるので、122 の exe から作る）

@@ -6,6 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 048 売上明細表（LU01）：詳細設定（FRM_LU01_002）で 消込 を「未消込」だけにして OK、集計（F1）に消込の残る売上伝票だけが出る。
+''' 詳細設定の条件を名前を付けて保存し、条件名の選択から選び直すとその条件で集計し、削除すると運用設定（C15_UNYO、LU01）から消える。
 ''' 画面は Main と同じく New FRM_LU01_001 で作って表示する（表示が要る：xvfb-run）。
 ''' 伝区・得意先・商品・売上伝票・消込はテスト用の会社 ZT48 に書き、後で消す。
 ''' </summary>
@@ -14,6 +15,8 @@ Public Class LU01Tests
     Inherits ProgramTestBase
 
     Private Const C_KAI As String = "ZT48"
+    ''' <summary>最初の既定の条件名</summary>
+    Private Const C_TOK As String = "得意先別売上明細表"
 
     Public Sub New()
         MyBase.New("LU01", C_KAI, "ZT48", "ZTPC48", "売上明細表", PI_LoadLogin:=False)
@@ -45,7 +48,7 @@ Public Class LU01Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
-        For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "M52_HIN", "D11_URI_HD", "D12_URI_BD", "D16_URI_KESI", "C16_OPERATION_LOG"}
+        For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "M52_HIN", "D11_URI_HD", "D12_URI_BD", "D16_URI_KESI", "C16_OPERATION_LOG", "C15_UNYO"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
         Next
     End Sub
@@ -69,6 +72,49 @@ Public Class LU01Tests
             Dim texts = Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 1).Text.Trim()).ToList()
             Assert.Contains("990002", texts)
             Assert.DoesNotContain("990001", texts)
+        End Using
+    End Sub
+    ''' <summary>保存条件の行の数（このプログラムの ID）</summary>
+    Private Shared Function SavedRows() As Integer
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_KEY FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU01' AND UNYO_KEY LIKE 'Joken%'", ds, "C15", New SqlParameter("@kai", C_KAI))
+        Return ds.Tables("C15").Rows.Count
+    End Function
+
+    <Fact>
+    Public Sub Dialog_SavesChoosesAndDeletesNamedCondition()
+        Using f As New FRM_LU01_001()
+            f.Show()
+            Application.DoEvents()
+            '詳細設定で 未消込 だけにして名前を付けて保存
+            Using d As New FRM_LU01_002(Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text)
+                d.Show()
+                Application.DoEvents()
+                Ctl(Of Ctl_ColorCheck)(d, "chkKesiAll").Checked = False
+                Answer({f, d}, "ZT未消込", Sub() Ctl(Of Button)(d, "btnHozonNamae").PerformClick())
+                Assert.True(SavedRows() > 0)
+                Assert.True(Ctl(Of Button)(d, "btnHozonSakujo").Enabled)
+            End Using
+
+            '既定の条件（両方の伝票）に戻してから、保存した条件を選び直して集計（未消込の伝票だけ）
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim slips As Func(Of List(Of String)) = Function() Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 1).Text.Trim()).ToList()
+            Invoke(f, "JokenSelectChanged", C_TOK)
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+            Assert.Contains("990001", slips())
+            Invoke(f, "JokenSelectChanged", "ZT未消込")
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+            Assert.Contains("990002", slips())
+            Assert.DoesNotContain("990001", slips())
+
+            '削除
+            Using d As New FRM_LU01_002(Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text)
+                d.Show()
+                Application.DoEvents()
+                Answer({f, d}, "", Sub() Ctl(Of Button)(d, "btnHozonSakujo").PerformClick())
+                Assert.Equal(0, SavedRows())
+                Assert.Equal(C_TOK, Ctl(Of Ctl_GcColorCombo)(d, "cboJoken").SelectedItem.Text)
+            End Using
         End Using
     End Sub
 End Class
