@@ -451,8 +451,9 @@ Namespace FarPoint.Win.Spread
             End If
         End Sub
 
-        ''' <summary>Exchanges the cells of two blocks of the same size.</summary>
+        ''' <summary>Exchanges the cells of two blocks of the same size (column -1: whole rows, as Spread takes it).</summary>
         Public Sub SwapRange(fromRow As Integer, fromColumn As Integer, toRow As Integer, toColumn As Integer, rowCount As Integer, columnCount As Integer, swapActiveCell As Boolean)
+            If fromColumn = -1 Then fromColumn = 0 : toColumn = 0 : columnCount = Me.ColumnCount
             For r = 0 To rowCount - 1
                 For c = 0 To columnCount - 1
                     Dim a = mData.Get(fromRow + r, fromColumn + c)

@@ -96,4 +96,37 @@ Public Class D71Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 明細の行メニュー「行を上に移動」：2件目の明細（電区 611、入金額 222）が1件目（電区 610、入金額 111）と入れ替わる
+    ''' </summary>
+    <Fact>
+    Public Sub RowMenu_MovesDetailUp()
+        AddCustomer()
+        Using f As New DepositEntryForm()
+            Dim sh As SheetView = Nothing
+            Dim msgs As List(Of String) = WithMessages(f,
+                Sub()
+                    f.Show()
+                    Application.DoEvents()
+                    Dim tok As TextBox = Ctl(Of TextBox)(f, "txtTokskCd")
+                    tok.Text = C_TOK
+                    tok.Modified = True
+                    Invoke(f, "txtTokskCd_KeyDown", tok, New KeyEventArgs(Keys.Enter))
+                    Application.DoEvents()
+                    '明細は2段：1件目が 0-1 行、2件目が 2-3 行（下段・5列目が入金額、8列目が電区コード）
+                    sh = Ctl(Of FpSpread)(f, "DetailSheet").ActiveSheet
+                    sh.Cells(1, 5).Value = 111D
+                    sh.Cells(3, 5).Value = 222D
+                    Invoke(f, "ShowEditor", 3, 5, True, False)
+                    Invoke(f, "mnuRowUp_Click", Nothing, EventArgs.Empty)
+                End Sub,
+                Sub(texts) Application.DoEvents())
+            Assert.Empty(msgs)
+            Assert.Equal("611", sh.Cells(1, 8).Text)
+            Assert.Equal(222D, CDec(sh.Cells(1, 5).Value))
+            Assert.Equal("610", sh.Cells(3, 8).Text)
+            Assert.Equal(111D, CDec(sh.Cells(3, 5).Value))
+        End Using
+    End Sub
+
 End Class
