@@ -20,7 +20,7 @@ bash stubs/azurefiles/start.sh >/dev/null 2>&1 || true
 
 # what the desktop opens the program's files with (xdg-open: .xlsx, .txt, .pdf, .htm, web pages)
 need=()
-for p in xdg-utils gnumeric mousepad mupdf netsurf-gtk; do
+for p in xdg-utils gnumeric mousepad mupdf netsurf-gtk sylpheed; do
     dpkg -s "$p" >/dev/null 2>&1 || need+=("$p")
 done
 if [ ${#need[@]} -gt 0 ]; then

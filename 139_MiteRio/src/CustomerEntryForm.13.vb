@@ -366,7 +366,7 @@ Partial Public Class CustomerEntryForm
     Private Sub btnUrl_Click(sender As Object, e As EventArgs) Handles btnUrl.Click
         If Trim(Me.txtUrl.Text) = "" Then Exit Sub
         ' The text is handed as is to the shell, which opens it with the default handler.
-        Process.Start(Me.txtUrl.Text)
+        COM08_OpenFile(Me.txtUrl.Text)
 
     End Sub
 
@@ -374,7 +374,7 @@ Partial Public Class CustomerEntryForm
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnMail.Click
         If Trim(Me.txtMail.Text) = "" Then Exit Sub
         ' The mailto: prefix makes the shell open the default mail client addressed to this text.
-        Process.Start("mailto:" & Me.txtMail.Text)
+        COM08_OpenFile("mailto:" & Me.txtMail.Text)
 
     End Sub
 

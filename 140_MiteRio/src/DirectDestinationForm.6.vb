@@ -291,7 +291,7 @@ Partial Public Class DirectDestinationForm
 
         Try
             If Trim(txtUrl.Text) <> "" Then
-                System.Diagnostics.Process.Start(txtUrl.Text)
+                COM08_OpenFile(txtUrl.Text)
             End If
         Catch ex As Exception
 
@@ -305,7 +305,7 @@ Partial Public Class DirectDestinationForm
             If Trim(txtMail.Text) <> "" Then
                 ' The mailto: prefix makes the system open its default mail handler for the
                 ' address.
-                System.Diagnostics.Process.Start("mailto:" & txtMail.Text)
+                COM08_OpenFile("mailto:" & txtMail.Text)
             End If
         Catch ex As Exception
 

@@ -442,7 +442,7 @@ Partial Public Class FRM_M42_001
     Private Sub btnUrl_Click(sender As Object, e As EventArgs) Handles btnUrl.Click
         Try
             If Trim(txtUrl.Text) <> "" Then
-                Process.Start(txtUrl.Text)   'ホームページに接続
+                COM08_OpenFile(txtUrl.Text)   'ホームページに接続
             End If
         Catch ex As Exception
         End Try
@@ -453,7 +453,7 @@ Partial Public Class FRM_M42_001
             If Trim(txtMail.Text) <> "" Then
                 ' The mailto: prefix makes the default mail program open a new message to this
                 ' address.
-                Process.Start("mailto:" & txtMail.Text)     'メールに接続
+                COM08_OpenFile("mailto:" & txtMail.Text)     'メールに接続
             End If
         Catch ex As Exception
         End Try
