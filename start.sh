@@ -18,7 +18,7 @@ bash stubs/smtp/start.sh >/dev/null 2>&1 || true
 # the stand-in Azure file share (stubs/azurefiles) that WebReport publishing writes to
 bash stubs/azurefiles/start.sh >/dev/null 2>&1 || true
 
-# what the desktop opens the program's files with (xdg-open: .xlsx, .txt, .pdf, .htm, web pages)
+# what the desktop opens the program's files and addresses with (xdg-open: .xlsx, .txt, .pdf, .htm, http(s), mailto)
 need=()
 for p in xdg-utils gnumeric mousepad mupdf netsurf-gtk sylpheed; do
     dpkg -s "$p" >/dev/null 2>&1 || need+=("$p")
@@ -26,6 +26,8 @@ done
 if [ ${#need[@]} -gt 0 ]; then
     apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq "${need[@]}" >/dev/null || true
 fi
+# netsurf-gtk claims web pages but not the http(s) addresses themselves
+[ -n "$(xdg-mime query default x-scheme-handler/https 2>/dev/null)" ] || xdg-mime default netsurf-gtk.desktop x-scheme-handler/http x-scheme-handler/https 2>/dev/null || true
 
 if [ -n "$1" ]; then
     EXE=bin/FkHb_$1.exe
