@@ -20,7 +20,7 @@ Module MDL_DR21_Main
             blnMutexGeted = False
 
             '多重起動チェック用のミューテックス名を生成
-            strAppGuid = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            strAppGuid = Replace(Application.ExecutablePath, "\", "")
             m_mutex = New Mutex(False, strAppGuid)
             If m_mutex.WaitOne(0, False) = False Then
                 blnMutexGeted = False
@@ -35,7 +35,7 @@ Module MDL_DR21_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            gstrPgID = C_PG_ID
+            gstrPgID = Replace(IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath), "FkHb_", "")   'DR21 from the menu, D21S as the slips start it (FkHb_D21S.exe)
 
             '初期化処理・終了処理については共通関数を呼んでいます
             If (FK01_Initialize(True, strErrMsg) <> 0) Then Exit Sub
