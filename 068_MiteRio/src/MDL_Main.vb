@@ -20,7 +20,7 @@ Module MDL_Main
             blnFlag = False
 
             'Mutexオブジェクトを作成する
-            retStr = Replace(My.Application.Info.DirectoryPath + My.Application.Info.AssemblyName + ".exe", "\", "")
+            retStr = Replace(Application.ExecutablePath, "\", "")
             ' Backslashes are stripped because a backslash in a mutex name is reserved for a
             ' namespace prefix. The name follows the exe path, so only one copy per install folder
             ' can run.
@@ -42,7 +42,7 @@ Module MDL_Main
             Application.SetCompatibleTextRenderingDefault(False)
 
             '初期処理
-            FK01.gstrPgID = C_PG_ID
+            FK01.gstrPgID = Replace(IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath), "FkHb_", "")   'DR41 from the menu, D41S as the slips start it (FkHb_D41S.exe)
             If (FK01.FK01_Initialize(True, strTitle) <> 0) Then
                 Exit Sub
             End If
