@@ -80,7 +80,7 @@ Partial Public Class FRM_D33_001
     Friend WithEvents lblHaifuGap_Sonota As Label
 
     ''' <summary>
-    ''' Declares the Win32 Sleep function, which blocks the calling thread for the given number of
+    ''' Sleep, as Win32's, blocks the calling thread for the given number of
     ''' milliseconds. If it is called on the UI thread, the form neither repaints nor takes input
     ''' for that time.
     ''' </summary>
