@@ -529,6 +529,7 @@ Namespace FarPoint.Win.Spread
             If Not mLayoutPending Then Return
             mLayoutPending = False
             UpdateScrollBars()
+            SetTop(mTopRow, False)   'rows removed or the view grown: the top row comes back within the rows
             PlaceEditor()
         End Sub
 

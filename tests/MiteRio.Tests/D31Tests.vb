@@ -136,4 +136,35 @@ Public Class D31Tests
         Assert.NotEmpty(lg.Tables("LOG").Rows)
     End Sub
 
+    <Fact>
+    Public Sub F5_NewPurchase_HistoryShowsItsLines()
+        AddMasters()
+        SaveNewPurchase()
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT DEN_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", ds, "D31",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR)))
+        '011 仕入更新履歴照会（DR31）で伝票No を入れて Enter：新規の履歴と、その明細1行（2段）
+        Using f As New PurchaseHistoryForm()
+            f.Show()
+            Application.DoEvents()
+            Dim dn As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNo")
+            dn.Text = CStr(ds.Tables("D31").Rows(0)("DEN_NO"))
+            dn.Modified = True
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "txtDenNo_KeyDown", dn, New KeyEventArgs(Keys.Enter)), Sub(texts) Application.DoEvents())
+            Assert.Empty(msgs)
+            Assert.Equal("新規", Ctl(Of Label)(f, "lblLogFl").Text)
+            Dim sh As SheetView = CType(f.GetType().GetProperty("spd1_Main", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SheetView)
+            Assert.Equal(2, sh.RowCount)
+            Dim cells As New List(Of String)
+            For c As Integer = 0 To sh.ColumnCount - 1
+                cells.Add(sh.Cells(0, c).Text.Trim)
+                cells.Add(sh.Cells(1, c).Text.Trim)
+            Next
+            Assert.Contains(C_HIN, cells)
+            Assert.Contains("仕入テスト商品", cells)
+            '明細は画面に見えていること（行が先頭からスクロールされて外れていない）
+            Assert.False(Ctl(Of FpSpread)(f, "DetailSpread").GetCellRectangle(0, 0, 0, cells.IndexOf(C_HIN) \ 2).IsEmpty)
+        End Using
+    End Sub
+
 End Class
