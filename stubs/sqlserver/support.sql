@@ -95,20 +95,22 @@ CREATE OR REPLACE FUNCTION public.tsql_isnull_n(x timestamp, n integer) RETURNS 
     LANGUAGE sql IMMUTABLE AS $$ SELECT COALESCE(x, '1900-01-01'::timestamp + n * interval '1 day') $$;
 
 -- SQL Server converts implicitly where PostgreSQL does not:
--- a string compared with a number is read as a number ...
+-- a string compared with a number is read as a number (all blanks against an integer as 0) ...
 DO $$
 DECLARE
     ops text[] := ARRAY['=', '<>', '<', '>', '<=', '>='];
     nts text[] := ARRAY['integer', 'bigint', 'numeric'];
-    i int; t text; fn text;
+    i int; t text; fn text; na text; nb text;
 BEGIN
     FOR i IN 1 .. array_length(ops, 1) LOOP
         FOREACH t IN ARRAY nts LOOP
             fn := 'tsql_cmp_' || i || '_' || replace(t, ' ', '_');
+            na := CASE WHEN t = 'numeric' THEN 'a::numeric' ELSE 'CASE WHEN trim(a) = '''' THEN 0 ELSE a::numeric END' END;
+            nb := CASE WHEN t = 'numeric' THEN 'b::numeric' ELSE 'CASE WHEN trim(b) = '''' THEN 0 ELSE b::numeric END' END;
             EXECUTE format('CREATE OR REPLACE FUNCTION public.%I(a text, b %s) RETURNS boolean '
-                           'LANGUAGE sql IMMUTABLE AS $f$ SELECT a::numeric %s b $f$', fn || '_l', t, ops[i]);
+                           'LANGUAGE sql IMMUTABLE AS $f$ SELECT %s %s b $f$', fn || '_l', t, na, ops[i]);
             EXECUTE format('CREATE OR REPLACE FUNCTION public.%I(a %s, b text) RETURNS boolean '
-                           'LANGUAGE sql IMMUTABLE AS $f$ SELECT a %s b::numeric $f$', fn || '_r', t, ops[i]);
+                           'LANGUAGE sql IMMUTABLE AS $f$ SELECT a %s %s $f$', fn || '_r', t, ops[i], nb);
             IF NOT EXISTS (SELECT 1 FROM pg_operator WHERE oprname = ops[i]
                            AND oprleft = 'text'::regtype AND oprright = t::regtype) THEN
                 EXECUTE format('CREATE OPERATOR public.%s (LEFTARG = text, RIGHTARG = %s, FUNCTION = public.%I)',

@@ -649,12 +649,12 @@ def _expr_kind(e, types):
 
 
 def _typed_empty(e, kind):
-    """A '' literal taken as SQL Server takes it against a number (0) or a datetime
-    (1900-01-01); a datetime literal written hh:mm:ss:fff (milliseconds after a colon)."""
+    """A '' (or all-blank) literal taken as SQL Server takes it against a number (0) or a
+    datetime (1900-01-01); a datetime literal written hh:mm:ss:fff (milliseconds after a colon)."""
     lit = e.unalias() if isinstance(e, exp.Alias) else e
     if not (isinstance(lit, exp.Literal) and lit.is_string):
         return
-    if lit.this == "" and kind in ("number", "datetime"):
+    if lit.this.strip(" ") == "" and kind in ("number", "datetime"):
         lit.replace(exp.Literal.number(0) if kind == "number" else exp.Literal.string("1900-01-01 00:00:00"))
         return
     m = _DT_COLON_MS.match(lit.this) if kind == "datetime" else None
@@ -729,10 +729,34 @@ def _insert(toks, info):
         cols = ""
         if paren < len(head):
             cols = " (" + ", ".join(qi(t.text) for t in head[paren:] if t.kind in ("word", "ident")) + ")"
+        vals = toks[vi + 1:]
+        types = info.get("types")
+        if cols and types is not None:
+            # '' or blanks stored into a number column: SQL Server stores 0
+            names = [t.text for t in head[paren:] if t.kind in ("word", "ident")]
+            k, depth = 0, 0
+            for n, t in enumerate(vals):
+                if t.text == "(":
+                    depth += 1
+                    k = 0 if depth == 1 else k
+                elif t.text == ")":
+                    depth -= 1
+                elif t.text == "," and depth == 1:
+                    k += 1
+                elif t.kind == "str" and t.text[1:-1].strip(" ") == "" and k < len(names) \
+                        and _kind(types(name, names[k].lower())) == "number":
+                    vals[n] = Tok("num", "0")
         vals = "".join(" " + t.text if t.kind in _LITERAL_KINDS or t.kind == "word" else t.text
-                       for t in toks[vi + 1:])
+                       for t in vals)
         return Stmt("dml", "INSERT INTO %s%s VALUES%s" % (qi(name), cols, vals), curcmd=0xC3)
     tree = _tsql_parse(_text(toks))
+    if isinstance(tree, exp.Insert) and isinstance(tree.expression, exp.Values) and isinstance(tree.this, exp.Schema):
+        tbl = tree.this.this.name
+        kinds = [_kind(info["types"](tbl, c.name.lower())) if info.get("types") else None
+                 for c in tree.this.expressions]
+        for row in tree.expression.expressions:
+            for e, kind in zip(row.expressions, kinds):
+                _typed_empty(e, kind)
     # INSERT ... SELECT '' AS col: SQL Server converts '' to the column's type (1900-01-01 for a date);
     # typed as text it goes through the assignment casts of support.sql
     sel = tree.expression if isinstance(tree, exp.Insert) else None
@@ -788,6 +812,13 @@ def _update(toks, info):
     if where_text:
         sel_text += " WHERE " + where_text
     sel = _tsql_parse(sel_text)
+    types = info.get("types")
+    _type_empty_strings(sel, types)
+    if types is not None:
+        # SET col = '' (or blanks) on a number column: SQL Server stores 0
+        tname = next((t for a, t in _from_targets(sel) if target.lower() in (a, t)), target)
+        for l, r in zip(lhs, sel.expressions):
+            _typed_empty(r, _kind(types(tname, l.lower())))
     sets = ", ".join("%s = %s" % (qi(l), _piece(r)) for l, r in zip(lhs, sel.expressions))
     where = sel.args.get("where")
     where_sql = _piece(where.this) if where else None

@@ -50,12 +50,10 @@ Public Class D06Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "受注テスト商品"))))
     End Sub
 
-    <Fact>
-    Public Sub F5_NewOrder_WritesHeaderAndDetail()
-        AddMasters()
-        Dim msgs As List(Of String)
+    ''' <summary>画面で新規の受注（商品 5 個 × 1000 円）を入れて F5：出たメッセージ</summary>
+    Private Function SaveNewOrder() As List(Of String)
         Using f As New FRM_D06_001()
-            msgs = WithMessages(f,
+            Return WithMessages(f,
                 Sub()
                     f.Show()
                     Application.DoEvents()
@@ -76,7 +74,12 @@ Public Class D06Tests
                     Invoke(f, "SubF5Syori")
                 End Sub)
         End Using
+    End Function
 
+    <Fact>
+    Public Sub F5_NewOrder_WritesHeaderAndDetail()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewOrder()
         Dim ds As New DataSet
         FK01.gcnnMain.ExecuteAdapter("SELECT H.JYU_NO, H.TAN_CD, H.TOTAL_KIN, H.LINE_CNT, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
                                      " FROM D06_JYU_HD H INNER JOIN D07_JYU_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.JDATA_NO = H.JDATA_NO" &
@@ -94,6 +97,36 @@ Public Class D06Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
         Assert.Contains("受注No[" & rows(0)("JYU_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>047 受注関連集計（LU54）：受注No の範囲（その受注の番号～同じ番号）で集計すると、その受注の明細が出ること</summary>
+    <Fact>
+    Public Sub LU54_OrderNoRange_FindsTheOrder()
+        AddMasters()
+        SaveNewOrder()
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT JYU_NO FROM D06_JYU_HD WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd", ds, "D06",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK)))
+        Dim jyuNo As String = ds.Tables("D06").Rows(0)("JYU_NO").ToString.Trim
+        Using f As New FRM_LU54_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of RadioButton)(f, "radJyu").Checked = True
+            Ctl(Of CheckBox)(f, "chkUri").Checked = True   'リレー表示：売上
+            Ctl(Of Ctl_GcColorText)(f, "txtDenNoFr").Text = jyuNo
+            Ctl(Of Ctl_GcColorText)(f, "txtDenNoTo").Text = jyuNo
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "btnSearch_Click", f, EventArgs.Empty), Sub(texts) Application.DoEvents())
+            Assert.Empty(msgs)
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim cells As New List(Of String)
+            For r As Integer = 0 To sh.RowCount - 1
+                For c As Integer = 0 To sh.ColumnCount - 1
+                    cells.Add(sh.Cells(r, c).Text.Trim)
+                Next
+            Next
+            Assert.Contains(jyuNo, cells)
+            Assert.Contains("受注テスト商品", cells)
+        End Using
     End Sub
 
 End Class
