@@ -67,10 +67,8 @@ Public Class D01Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "見積テスト商品"))))
     End Sub
 
-    <Fact>
-    Public Sub F5_NewQuotation_WritesHeaderAndDetail()
-        AddMasters()
-        Dim msgs As List(Of String)
+    ''' <summary>画面で新規の見積（商品 5 個 × 1000 円）を入れて F5：出たメッセージ</summary>
+    Private Function SaveNewQuotation() As List(Of String)
         Using f As New FRM_D01_001()
             f.Show()
             Application.DoEvents()
@@ -92,9 +90,14 @@ Public Class D01Tests
             EnterCell(f, 4, C_HIN)
             EnterCell(f, 11, 5D)
             EnterCell(f, 19, 1000D)
-            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+            Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
+    End Function
 
+    <Fact>
+    Public Sub F5_NewQuotation_WritesHeaderAndDetail()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewQuotation()
         Dim ds As New DataSet
         FK01.gcnnMain.ExecuteAdapter("SELECT H.MIT_NO, H.TAN_CD, H.TOTAL_KIN, H.LINE_CNT, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
                                      " FROM D01_MIT_HD H INNER JOIN D02_MIT_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.MDATA_NO = H.MDATA_NO" &
@@ -112,6 +115,38 @@ Public Class D01Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
         Assert.Contains("見積No[" & rows(0)("MIT_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>004 海外文書(見積)（DL41）：海外の得意先の見積を見積No の範囲で検索し、エクセル（F11）で見積書のファイルを書くこと</summary>
+    <Fact>
+    Public Sub DL41_MitNoRange_WritesExcelQuotation()
+        AddMasters()
+        FK01.gcnnMain.RunSql("UPDATE M32_TOKSK SET GAIKOKU_FL = 1 WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd", 0,
+                             New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        SaveNewQuotation()
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT MIT_NO FROM D01_MIT_HD WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd", ds, "D01",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK)))
+        Dim mitNo As String = ds.Tables("D01").Rows(0)("MIT_NO").ToString.Trim
+        'DL41 として（その帳票の型を実行ファイルの場所から読み、出力先はこのテストのフォルダ）
+        FK01.gstrPgID = "DL41"
+        FK01.gstrPgNm = "海外文書(見積)"
+        FK01.gstrMyTmpDirNm = m_dir
+        FK01.gstrXlsDirNm = IO.Path.GetDirectoryName(GetType(D01Tests).Assembly.Location)
+        Using f As New FRM_DL41_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of RadioButton)(f, "rdoHakkoAll").Checked = True
+            Ctl(Of Ctl_GcColorText)(f, "txtMitNoFr").Text = mitNo
+            Ctl(Of Ctl_GcColorText)(f, "txtMitNoTo").Text = mitNo
+            Ctl(Of CheckBox)(f, "chkPreview").Checked = False   '出力後にファイルを開かない
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "btnSearch_Click", f, EventArgs.Empty), Sub(texts) Application.DoEvents())
+            Assert.Empty(msgs)
+            Assert.Equal(1, Ctl(Of FpSpread)(f, "spdBody").ActiveSheet.RowCount)
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF11Syori"), Sub(texts) Application.DoEvents())
+            Assert.Equal(New String() {"出力しました"}, msgs.Where(Function(m) m IsNot Nothing).ToArray())
+        End Using
+        Assert.True(IO.File.Exists(IO.Path.Combine(m_dir, "QUOTATION(見積テスト得意先_見積No" & mitNo & ").xlsx")))
     End Sub
 
 End Class
