@@ -153,7 +153,8 @@ Public Module Com06
         Dim t As String = If(PI_Ymd, "").Trim
         Select Case PI_Type
             Case DATESTR_TYPE.YMD
-                Return Date.ParseExact(t, "yyyyMMdd", m_inv)
+                ' 021 の販売年度追加は yyyyMMdd を "yyyy/MM/dd" に組み直して渡す
+                Return Date.ParseExact(t, New String() {"yyyyMMdd", "yyyy/MM/dd"}, m_inv, DateTimeStyles.None)
             Case DATESTR_TYPE.SLASH_YMD
                 Return Date.ParseExact(t, New String() {"yyyy/MM/dd", "yyyy/M/d"}, m_inv, DateTimeStyles.None)
             Case Else

@@ -265,16 +265,16 @@ Public Class SalesYearForm
                                      , SpdComm.genmCellState.UnEditable_Skip)
 
             '-------------------------------------------------------------------------------
-            '   ステータス域の設定
+            '   最終行（最新の年度）の削除チェックだけは入力可とする
+            '   (削除チェックのスタイルは最終行だけに付く。保護されたシートではロックされたチェックは押せない)
             '-------------------------------------------------------------------------------
-            '   最終行は入力不可とする
             Dim iStatusRow As Integer = spdMain.ActiveSheet.RowCount - 1
             iCol = enmCol.DelBtn
 
             SpdComm.SetCellState(spdMain.ActiveSheet _
                                      , iStatusRow _
                                      , iCol _
-                                     , SpdComm.genmCellState.UnEditable_Skip)
+                                     , SpdComm.genmCellState.Editable_NoSkip)
 
             returnCode = 0
         Catch ex As Exception
@@ -380,8 +380,10 @@ Public Class SalesYearForm
 
     Private Sub spdMain_ButtonClicked(sender As Object, e As FarPoint.Win.Spread.EditorNotifyEventArgs) Handles spdMain.ButtonClicked
         SetLineBackColor(e.Row)
-        ' Clicking a check box enables adding again, including after a load error had disabled it.
+        ' Clicking a check box enables adding again, including after a load error had disabled it,
+        ' and deleting the ticked year.
         btnAdd.Enabled = True
+        btnDelete.Enabled = True
     End Sub
 
     Private Sub spdMain_Enter(sender As Object, e As EventArgs) Handles spdMain.Enter
