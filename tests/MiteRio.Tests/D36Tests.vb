@@ -42,7 +42,8 @@ Public Class D36Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
-        FK01.gstrAddParam = m_savedParam
+        '基底のコンストラクタから呼ばれる 1 回目はまだ保存前
+        If m_savedParam IsNot Nothing Then FK01.gstrAddParam = m_savedParam
         For Each tbl As String In New String() {"C06_DENKU", "M42_SIRSK", "D31_SIR_HD", "D32_SIR_BD", "D81_SHA_HD", "D82_SHA_BD", "D36_SIR_KESI",
                                                 "DR81_SHA_HD_LOG", "DR82_SHA_BD_LOG", "C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
