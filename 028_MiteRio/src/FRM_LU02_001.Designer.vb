@@ -26,6 +26,9 @@ Partial Class FRM_LU02_001
     Friend WithEvents lblSeqskTitle As System.Windows.Forms.Label
     Friend WithEvents txtSeqskCd As Ctl_GcCdBox
     Friend WithEvents lblSeqskRm As System.Windows.Forms.Label
+    Friend WithEvents btnHozonNamae As System.Windows.Forms.Button
+    Friend WithEvents btnHozonUwagaki As System.Windows.Forms.Button
+    Friend WithEvents btnHozonSakujo As System.Windows.Forms.Button
     Friend WithEvents btnSearch As System.Windows.Forms.Button
     Friend WithEvents spdMain As FarPoint.Win.Spread.FpSpread
     Friend WithEvents spdMain_Sheet1 As FarPoint.Win.Spread.SheetView
@@ -43,6 +46,9 @@ Partial Class FRM_LU02_001
         Me.lblSeqskTitle = New System.Windows.Forms.Label()
         Me.txtSeqskCd = New Ctl_GcCdBox(Me.components)
         Me.lblSeqskRm = New System.Windows.Forms.Label()
+        Me.btnHozonNamae = New System.Windows.Forms.Button()
+        Me.btnHozonUwagaki = New System.Windows.Forms.Button()
+        Me.btnHozonSakujo = New System.Windows.Forms.Button()
         Me.btnSearch = New System.Windows.Forms.Button()
         Me.spdMain = New FarPoint.Win.Spread.FpSpread()
         Me.spdMain_Sheet1 = New FarPoint.Win.Spread.SheetView()
@@ -61,6 +67,9 @@ Partial Class FRM_LU02_001
         Me.pnlJoken.Controls.Add(Me.lblSeqskTitle)
         Me.pnlJoken.Controls.Add(Me.txtSeqskCd)
         Me.pnlJoken.Controls.Add(Me.lblSeqskRm)
+        Me.pnlJoken.Controls.Add(Me.btnHozonNamae)
+        Me.pnlJoken.Controls.Add(Me.btnHozonUwagaki)
+        Me.pnlJoken.Controls.Add(Me.btnHozonSakujo)
         Me.pnlJoken.Controls.Add(Me.btnSearch)
         Me.pnlJoken.Dock = System.Windows.Forms.DockStyle.Top
         Me.pnlJoken.Name = "pnlJoken"
@@ -131,6 +140,39 @@ Partial Class FRM_LU02_001
         Me.lblSeqskRm.AutoSize = True
         Me.lblSeqskRm.Location = New System.Drawing.Point(506, 38)
         Me.lblSeqskRm.Name = "lblSeqskRm"
+        '
+        'btnHozonNamae
+        '
+        Me.btnHozonNamae.BackColor = System.Drawing.Color.FromArgb(51, 153, 153)
+        Me.btnHozonNamae.ForeColor = System.Drawing.Color.White
+        Me.btnHozonNamae.Location = New System.Drawing.Point(346, 4)
+        Me.btnHozonNamae.Name = "btnHozonNamae"
+        Me.btnHozonNamae.Size = New System.Drawing.Size(150, 27)
+        Me.btnHozonNamae.UseVisualStyleBackColor = False
+        Me.btnHozonNamae.TabIndex = 5
+        Me.btnHozonNamae.Text = "名前を付けて保存(&A)"
+        '
+        'btnHozonUwagaki
+        '
+        Me.btnHozonUwagaki.BackColor = System.Drawing.Color.FromArgb(51, 153, 153)
+        Me.btnHozonUwagaki.ForeColor = System.Drawing.Color.White
+        Me.btnHozonUwagaki.Location = New System.Drawing.Point(500, 4)
+        Me.btnHozonUwagaki.Name = "btnHozonUwagaki"
+        Me.btnHozonUwagaki.Size = New System.Drawing.Size(95, 27)
+        Me.btnHozonUwagaki.UseVisualStyleBackColor = False
+        Me.btnHozonUwagaki.TabIndex = 6
+        Me.btnHozonUwagaki.Text = "上書保存(&S)"
+        '
+        'btnHozonSakujo
+        '
+        Me.btnHozonSakujo.BackColor = System.Drawing.Color.FromArgb(51, 153, 153)
+        Me.btnHozonSakujo.ForeColor = System.Drawing.Color.White
+        Me.btnHozonSakujo.Location = New System.Drawing.Point(599, 4)
+        Me.btnHozonSakujo.Name = "btnHozonSakujo"
+        Me.btnHozonSakujo.Size = New System.Drawing.Size(95, 27)
+        Me.btnHozonSakujo.UseVisualStyleBackColor = False
+        Me.btnHozonSakujo.TabIndex = 7
+        Me.btnHozonSakujo.Text = "削除(&D)"
         '
         'btnSearch
         '

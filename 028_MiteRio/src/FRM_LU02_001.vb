@@ -1,4 +1,5 @@
 Imports FarPoint.Win.Spread
+Imports MiteRio.JokenDialogCom
 
 ''' <summary>
 ''' 入金明細表（LU02）のメイン画面。どのファイルにも無かったため、呼び出し元（MDL_LU02_Main、
@@ -22,6 +23,7 @@ Partial Public Class FRM_LU02_001
 
             SetJokenSource(cboJoken, m_defaultJoken, AddressOf MDL_LU02_001.SetDefaultJoken, AddressOf MDL_LU02_001.SetUserJoken)
             JokenSelectChanged(m_defaultJoken(0))
+            SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
 
             '初期値の設定（当月）
             txtDenYmdFr.Text = Now.ToString("yyyyMM", Globalization.DateTimeFormatInfo.InvariantInfo) & "01"
@@ -52,7 +54,33 @@ Partial Public Class FRM_LU02_001
 
     Private Sub cboJoken_DropDownOpening(sender As Object, e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles cboJoken.DropDownOpening
         OpenJokenSelect(e)
+        SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
     End Sub
+
+#Region "条件の保存・削除"
+    ''' <summary>画面の条件を m_Joken に移し、その名前で保存する</summary>
+    Private Function SaveJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        SetJokenFromCtrl()
+        m_Joken.JokenNm = PI_JokenNm
+        Return SaveUserJoken(PI_JokenNm, m_Joken, PO_ErrMsg)
+    End Function
+
+    ''' <summary>既定の条件を m_Joken に読んで画面に出す</summary>
+    Private Function LoadDefaultJoken(ByVal PI_JokenNm As String, ByRef PO_ErrMsg As String) As Integer
+        If SetDefaultJoken(PI_JokenNm, PO_ErrMsg) < 0 Then Return -255
+        SetCtrlFromJoken()
+        Return 0
+    End Function
+
+    Private Sub btnHozon_Click(sender As Object, e As EventArgs) Handles btnHozonNamae.Click, btnHozonUwagaki.Click, btnHozonSakujo.Click
+        Select Case True
+            Case sender Is btnHozonNamae : HozonNamae(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf SaveJoken)
+            Case sender Is btnHozonUwagaki : HozonUwagaki(C_MSGBOX_TITLE, cboJoken, AddressOf SaveJoken)
+            Case Else : HozonSakujo(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf LoadDefaultJoken)
+        End Select
+        SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
+    End Sub
+#End Region
 
     Protected Overrides Sub SetCtrlFromJoken()
         txtSeqskCd.Text = m_Joken.SeqskCd
