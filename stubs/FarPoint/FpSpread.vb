@@ -30,6 +30,7 @@ Namespace FarPoint.Win.Spread
         Private mLayoutPending As Boolean
         Private mSyncing As Boolean
         Private mResizeCol As Integer = -1
+        Private mDragAnchorRow As Integer = -1
         Private mResizeIsRow As Boolean
         Private mResizeStartX As Integer
         Private mResizeStartW As Single
@@ -832,7 +833,10 @@ Namespace FarPoint.Win.Spread
                     UpdateSelectionOnClick(sh, row, col, ModifierKeys)
                     If e.Button = MouseButtons.Left Then ClickCellType(sh, row, col, wasActive)
                 Case AreaKind.RowHeader
-                    If MoveActiveCell(row, sh.ActiveColumnIndex) AndAlso (SelectionBlockOptions And SelectionBlockOptions.Rows) <> 0 Then
+                    If sh.OperationMode = OperationMode.MultiSelect OrElse sh.OperationMode = OperationMode.ExtendedSelect Then
+                        ' Rows are what these modes select, whatever the block options say.
+                        If MoveActiveCell(row, sh.ActiveColumnIndex) Then UpdateSelectionOnClick(sh, row, sh.ActiveColumnIndex, ModifierKeys)
+                    ElseIf MoveActiveCell(row, sh.ActiveColumnIndex) AndAlso (SelectionBlockOptions And SelectionBlockOptions.Rows) <> 0 Then
                         sh.Sel.SetSelection(row, -1, 1, -1)
                         RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(View, New CellRange(row, -1, 1, -1)))
                     End If
@@ -868,6 +872,7 @@ Namespace FarPoint.Win.Spread
                     If (mods And Keys.Control) = 0 Then sh.Sel.ClearSelection()
                     range = New CellRange(row, -1, 1, -1)
                     sh.Sel.AddSelection(row, -1, 1, -1)
+                    If sh.OperationMode = OperationMode.ExtendedSelect Then mDragAnchorRow = row
                 Case Else
                     range = New CellRange(row, -1, 1, -1)
                     sh.Sel.SetSelection(row, -1, 1, -1)
@@ -905,10 +910,20 @@ Namespace FarPoint.Win.Spread
             Dim isRow As Boolean
             Dim edge = ResizeEdgeAt(e.Location, isRow)
             Cursor = If(edge < 0, Cursors.Default, If(isRow, Cursors.HSplit, Cursors.VSplit))
+            ' Dragging in an ExtendedSelect sheet stretches the last selected block of rows to the row under the mouse.
+            Dim kind As AreaKind, row, col As Integer
+            Dim sh = ActiveSheet
+            If mDragAnchorRow < 0 OrElse e.Button <> MouseButtons.Left OrElse sh Is Nothing OrElse sh.SelectionCount = 0 OrElse
+               Not HitTest(e.Location, kind, row, col) OrElse kind = AreaKind.ColumnHeader Then Return
+            Dim range As New CellRange(Math.Min(mDragAnchorRow, row), -1, Math.Abs(row - mDragAnchorRow) + 1, -1)
+            sh.Sel.Ranges(sh.SelectionCount - 1) = range
+            RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(View, range))
+            Invalidate()
         End Sub
 
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
             MyBase.OnMouseUp(e)
+            mDragAnchorRow = -1
             If mResizeCol >= 0 Then
                 Dim c = mResizeCol
                 mResizeCol = -1

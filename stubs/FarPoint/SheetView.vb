@@ -729,9 +729,10 @@ Namespace FarPoint.Win.Spread
         ''' <summary>Moves the active cell (ending an edit first); the grid does not raise EnterCell/LeaveCell for it.</summary>
         Public Sub SetActiveCell(row As Integer, column As Integer, clearSelection As Boolean)
             If mOwner IsNot Nothing Then mOwner.StopCellEditing()
+            ' Setting the cell that is already active keeps the selection (the grid sets it before EnterCell).
+            If clearSelection AndAlso Not (Math.Max(0, row) = mActiveRow AndAlso Math.Max(0, column) = mActiveCol) Then mSelection.Ranges.Clear()
             mActiveRow = Math.Max(0, row)
             mActiveCol = Math.Max(0, column)
-            If clearSelection Then mSelection.Ranges.Clear()
             OnChanged()
         End Sub
 
