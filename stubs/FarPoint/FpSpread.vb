@@ -89,6 +89,14 @@ Namespace FarPoint.Win.Spread
                 Return If(mSheets.Count = 0, -1, Math.Min(mActiveSheetIndex, mSheets.Count - 1))
             End Get
             Set(v As Integer)
+                ' As in Spread, a hidden sheet is not made active: the next visible sheet after it is.
+                If Not mInitializing Then
+                    Dim vis = v
+                    While vis >= 0 AndAlso vis < mSheets.Count AndAlso Not mSheets(vis).Visible
+                        vis += 1
+                    End While
+                    If vis < mSheets.Count Then v = vis
+                End If
                 If v = mActiveSheetIndex Then Return
                 StopCellEditing()
                 mActiveSheetIndex = v
