@@ -2706,7 +2706,7 @@ Public Class ReceiptDataAccess
             sql.AppendLine("   D12.DENKU_CD = C06.DENKU_CD) ")
             sql.AppendLine("WHERE ")
             sql.AppendLine(" D12.DATA_NO = " & PI_UriDataNo & " AND ")
-            sql.AppendLine(" C06.GENKAKE_FL = " & CInt(FKDef.genmGenKakeFl.Cash) & " AND ")
+            sql.AppendLine(" C06.GENKAKE_FL = " & CInt(FKDef.genmGenKakeFl.Kake) & " AND ")
             sql.AppendLine(" NOT( ")
             sql.AppendLine("     (C06.ZEIDEN_FL = " & FKDef.genmZeidenFl.ZeiLine & " AND D12.IKKATUZEI = 0) OR ")
             sql.AppendLine("     (C06.ZEIDEN_FL <> " & FKDef.genmZeidenFl.ZeiLine & " AND D12.KIN = 0) ")
