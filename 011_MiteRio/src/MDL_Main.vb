@@ -41,9 +41,9 @@ Module MDL_Main
             blnInitMutex = False
 
             ''// 二重起動防止 //
-            strFilePath = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            strFilePath = Replace(Application.ExecutablePath, "\", "")
             ' A mutex name may not contain a backslash, so the backslashes are removed from the
-            ' path. "C:\Tools" & "App" & ".exe" gives "C:ToolsApp.exe". Copies run from different
+            ' path. "C:\Tools\FkHb_DR31.exe" gives "C:ToolsFkHb_DR31.exe". Copies run from different
             ' folders do not block each other.
             m_mutex = New System.Threading.Mutex(False, strFilePath)
 
@@ -61,7 +61,7 @@ Module MDL_Main
                 Application.SetCompatibleTextRenderingDefault(False)
 
                 'PG_ID
-                FK01.gstrPgID = C_PG_ID
+                FK01.gstrPgID = Replace(IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath), "FkHb_", "")   'DR31 from the menu, D31S as the slips start it (FkHb_D31S.exe)
                 'FK共通部品を使用する場合はコール
                 If FK01.FK01_Initialize(True, strERR_MSG) <> 0 Then
                     ' Finally still runs here: it shows strERR_MSG if it is non-empty and releases

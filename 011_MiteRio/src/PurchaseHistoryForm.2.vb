@@ -158,7 +158,13 @@ Partial Public Class PurchaseHistoryForm
             lblJyuNo.Text = ""
             lblHtuNo.Text = ""
 
-            Call SubModeKeyInp()  'Loadが終わるとたらればとして呼ばれるStateChanged()のFKFormMode_KeyWaitのルートに無理やり持っていく
+            '起動元画面ハンドル（追加引数1）、追加引数2にデータNoがあれば伝票の参照から（FkHb_D31S.exe）クイック表示、なければ仕入Noの入力から
+            If FK01.gstrAddParam.Length >= 2 AndAlso IsNumeric(FK01.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+            If FK01.gstrAddParam.Length >= 3 AndAlso IsNumeric(FK01.gstrAddParam(2)) Then
+                SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))
+            Else
+                Call SubModeKeyInp()  'Loadが終わるとたらればとして呼ばれるStateChanged()のFKFormMode_KeyWaitのルートに無理やり持っていく
+            End If
             ' This is reached only after every setup step has returned 0.
             bComp = True
 

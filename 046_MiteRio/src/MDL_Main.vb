@@ -19,7 +19,7 @@ Module MDL_Main
             bMutexRet = False
 
             '再入チェック
-            asNoReentrantAppName = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            asNoReentrantAppName = Replace(System.Windows.Forms.Application.ExecutablePath, "\", "")
             ' The name is the full exe path with backslashes removed, because a backslash in a
             ' mutex name is read as a namespace separator. A copy in another folder gets a
             ' different name and can run alongside.
@@ -42,7 +42,7 @@ Module MDL_Main
                 System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
                 'FK01初期処理
-                gstrPgID = C_PG_ID
+                gstrPgID = Replace(IO.Path.GetFileNameWithoutExtension(System.Windows.Forms.Application.ExecutablePath), "FkHb_", "")   'DR81 from the menu, D81S as the slips start it (FkHb_D81S.exe)
                 ' On failure, FK01_Finalize is skipped, and any sErrMsg is shown in Finally.
                 If FK01_Initialize(True, sErrMsg) <> 0 Then
                     Exit Sub

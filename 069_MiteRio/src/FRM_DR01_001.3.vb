@@ -165,7 +165,13 @@ Partial Public Class FRM_DR01_001
 
             lblZeiKbn.Text = ""
 
-            SubModeKeyInp()
+            '起動元画面ハンドル（追加引数1）、追加引数2にデータNoがあれば伝票の参照から（FkHb_D01S.exe）クイック表示、なければ見積Noの入力から
+            If FK01.gstrAddParam.Length >= 2 AndAlso IsNumeric(FK01.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+            If FK01.gstrAddParam.Length >= 3 AndAlso IsNumeric(FK01.gstrAddParam(2)) Then
+                SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))
+            Else
+                SubModeKeyInp()
+            End If
 
             '初期化完了
             bMode = True

@@ -27,7 +27,7 @@ Module MDL_Main
 
             'アプリケーション起動パスの取得
             'インナーで返された値から円マークを消去(id名としては円マークは使用できない）
-            appExePath = Replace(My.Application.Info.DirectoryPath + My.Application.Info.AssemblyName + ".exe", "\", "")
+            appExePath = Replace(System.Windows.Forms.Application.ExecutablePath, "\", "")
             'アプリケーション名（パス付）でミューテックス名を生成する
             m_mutex = New System.Threading.Mutex(False, appExePath)
 
@@ -46,7 +46,7 @@ Module MDL_Main
                 System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
                 'FK01初期化関数の呼び出し
-                gstrPgID = C_PG_ID
+                gstrPgID = Replace(IO.Path.GetFileNameWithoutExtension(System.Windows.Forms.Application.ExecutablePath), "FkHb_", "")   'DR01 from the menu, D01S as the slips start it (FkHb_D01S.exe)
                 If FK01_Initialize(True, strMsg) <> 0 Then
                     ' Skips FK01_Finalize, but the message and mutex release in Finally still
                     ' run.
