@@ -41,7 +41,7 @@ Public Class LU02Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
-        For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "D71_NYUKN_HD", "D72_NYUKN_BD", "C16_OPERATION_LOG"}
+        For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "D71_NYUKN_HD", "D72_NYUKN_BD", "C16_OPERATION_LOG", "C15_UNYO"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
         Next
     End Sub
@@ -60,6 +60,44 @@ Public Class LU02Tests
             Assert.Equal(2, denNos.Where(Function(t) t = "990281").Count())
             Assert.DoesNotContain("990282", denNos)
             Assert.Equal(3000D, CDec(sh.Cells(sh.RowCount - 1, 12).Value))
+        End Using
+    End Sub
+
+    ''' <summary>保存した条件の行（C15_UNYO、LU02）の数</summary>
+    Private Shared Function SavedRows() As Integer
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_KEY FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU02'", ds, "C15", New SqlParameter("@kai", C_KAI))
+        Return ds.Tables("C15").Rows.Count
+    End Function
+
+    <Fact>
+    Public Sub Screen_SavesChoosesAndDeletesNamedCondition()
+        Using f As New FRM_LU02_001()
+            f.Show()
+            Application.DoEvents()
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim denNos As Func(Of List(Of String)) = Function() Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 4).Text.Trim()).ToList()
+            Assert.False(Ctl(Of Button)(f, "btnHozonSakujo").Enabled)
+
+            '請求先 Z28A を入れて名前を付けて保存
+            Ctl(Of Ctl_GcCdBox)(f, "txtSeqskCd").Text = "Z28A"
+            Answer({f}, "ZT請求先A", Sub() Ctl(Of Button)(f, "btnHozonNamae").PerformClick())
+            Assert.True(SavedRows() > 0)
+            Assert.True(Ctl(Of Button)(f, "btnHozonSakujo").Enabled)
+
+            '既定の条件（請求先なし）では両方、保存した条件を選び直すと Z28A の入金だけ
+            Invoke(f, "JokenSelectChanged", "請求先別入金明細表")
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+            Assert.Contains("990282", denNos())
+            Invoke(f, "JokenSelectChanged", "ZT請求先A")
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+            Assert.Contains("990281", denNos())
+            Assert.DoesNotContain("990282", denNos())
+
+            '削除すると行が消え、既定の条件に戻る
+            Answer({f}, "", Sub() Ctl(Of Button)(f, "btnHozonSakujo").PerformClick())
+            Assert.Equal(0, SavedRows())
+            Assert.Equal("請求先別入金明細表", Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text)
         End Using
     End Sub
 End Class
