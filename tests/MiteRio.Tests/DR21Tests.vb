@@ -5,6 +5,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 024 発注参照（DR21）：データNoで開いた伝票毎外税の発注は、外税計に明細の税の合計を、合計にその税込みの金額を出す（D21 の保存どおり）。
+''' 無いデータNo なら「存在しません」と断る。
 ''' 画面は Main と同じく起動引数（呼出し元・データNo）を入れて New FRM_DR21_001 で作って表示する（表示が要る：xvfb-run）。
 ''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。仕入先 ZT24 と発注（データNo 990024）を入れ、後で消す。
 ''' </summary>
@@ -15,6 +16,7 @@ Public Class DR21Tests
     Private Const C_KAI As String = "0001"
     Private Const C_SIR As String = "ZT24"
     Private Const C_HDATA_NO As Integer = 990024
+    Private ReadOnly m_param As String() = FK01.gstrAddParam
 
     Public Sub New()
         MyBase.New("DR21", C_KAI)
@@ -28,6 +30,7 @@ Public Class DR21Tests
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
+        If m_param IsNot Nothing Then FK01.gstrAddParam = m_param
     End Sub
 
     <Fact>
@@ -64,6 +67,22 @@ Public Class DR21Tests
         Finally
             FK01.gstrAddParam = saved
         End Try
+    End Sub
+
+    ''' <summary>データNo PI_DataNo を起動引数にして画面を表示し、PI_Check で見る。出たメッセージを返す</summary>
+    Private Shared Function Open(ByVal PI_DataNo As Integer, ByVal PI_Check As Action(Of Form)) As List(Of String)
+        FK01.gstrAddParam = New String() {"", "", CStr(PI_DataNo)}
+        Using f As New FRM_DR21_001()
+            Dim msgs As List(Of String) = WithMessages(f, Sub() f.Show(), Sub(texts) Application.DoEvents())
+            PI_Check(f)
+            Return msgs
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Open_RefusesADataNoWithoutOrder()
+        Dim msgs As List(Of String) = Open(990024, Sub(f) Exit Sub)
+        Assert.Contains(msgs, Function(m) m IsNot Nothing AndAlso m.StartsWith("指定された発注伝票は存在しません。"))
     End Sub
 
 End Class
