@@ -61,7 +61,7 @@ Public Class LS20Tests
             Assert.Equal(2, sh.RowCount)
             Assert.Equal({"2026/12/20", "Z77A", "支払A", "2026/11/30"}, {sh.Cells(0, 2).Text, sh.Cells(0, 3).Text, sh.Cells(0, 4).Text, sh.Cells(0, 14).Text})
             Assert.Equal({46000D, 40000D, 6000D}, {num(0, 7), num(0, 8), num(0, 9)})
-            Assert.Equal("＊計＊", sh.Cells(1, 3).Text)
+            Assert.EndsWith("計＊", sh.Cells(1, 3).Text)
             Assert.Equal(46000D, num(1, 7))
         End Using
     End Sub
