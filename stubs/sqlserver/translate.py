@@ -7,7 +7,8 @@
 # BACKUP DATABASE, SET, BEGIN/COMMIT/ROLLBACK TRAN, comparison operators written with a blank
 # inside (< =), trailing blanks of string literals compared with = / <> / IN (SQL Server pads
 # the shorter side), bare NULLs in a UNION branch (typed as the other branches' column, else
-# PostgreSQL makes them text). Identifiers are folded to lower case and
+# PostgreSQL makes them text), '' or all-blank literals against a number column (compared,
+# INSERT VALUES, UPDATE SET: 0). Identifiers are folded to lower case and
 # quoted, so PostgreSQL sees them case-insensitively as SQL Server does.
 import datetime
 import re
