@@ -28,6 +28,12 @@ Public Class D71Tests
         FK01.gcnnMain.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = @kai AND DATA_NO IN (SELECT DATA_NO FROM D71_NYUKN_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT71%')", 0, kai)
         FK01.gcnnMain.RunSql("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT71%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT71%'", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"D16_URI_KESI", "D12_URI_BD", "D11_URI_HD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO = 997101", 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each tbl As String In New String() {"M66_RATE", "M65_TUKA"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TUKA_CD = 'USD'", 0, New SqlParameter("@kai", C_KAI))
+        Next
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -79,6 +85,73 @@ Public Class D71Tests
         Assert.Equal("610", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(12345D, CDec(rows(0)("KIN")))
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>
+    ''' 外貨の得意先（ZT71G、USD）の外貨売上（DATA_NO 997101：円 14,500・外貨 100.00）を売上伝票指定で選び、レート 150 で F5：
+    ''' 振込額 610 が 15,000、差額の行 61B が -500（確認なしで保存）、選んだ売上が入金に結び付く（D16_URI_KESI）
+    ''' </summary>
+    <Fact>
+    Public Sub F5_ForeignSaleReceipt_WritesDifferenceRowAndLinksTheSale()
+        Dim ym As String = Date.Today.ToString("yyyyMM")
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M65_TUKA (KAISYA_CD, TUKA_CD, KIN_KETA, TANKA_KETA, TUKA_NM, TUKA_KIGO, CNTER) VALUES (@kai, 'USD', 2, 2, 'USD', '$', 0)", 0,
+                                                  New SqlParameter("@kai", C_KAI))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M66_RATE (KAISYA_CD, TUKA_CD, YM, RATE, CNTER) VALUES (@kai, 'USD', @ym, 150, 0)", 0,
+                                                  New SqlParameter("@kai", C_KAI), New SqlParameter("@ym", ym))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_NM2, TOKSK_RM, SIME_TYPE, SIME_YMD1, SIYO_KBN, GENKAKE_FL," &
+            " SEK_PRN_FL, JIGYOU_CD, SEIQ_SIM_YMD, NYUKIN_GRP_KBN, TUKA_CD, TOKSK_SYUBETU, JIDO_KOZA_SYU, SIME_TIME, KAKUTEI_TIME, GAIKOKU_FL, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, 'ZT71G', 'ZT71G', 'ZT71G', '', 'ZT71G', 0, 99, 1, 1, 1, '', '20261099', '', 'USD', '0', '0', '2026/01/01 00:00', '2026/01/01 00:00', 1, GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, TOKSK_CD, SEQSK_CD, KEIJO_FL, TAX_PROC_FL, TENSO_FL, TAN_CD, GENKAKE_FL, TUKA_CD, RATE, CNTER)" &
+            " VALUES (@kai, 997101, @ymd, 997101, 'ZT71G', 'ZT71G', 1, 0, 0, '9999', 1, 'USD', 145, 0)", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@ymd", ym & "01"))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, SUR, TANKA, KIN, ZEIOFF, ZEI, IKKATUZEI, GAI_KIN, GAI_TANKA, CNTER)" &
+            " VALUES (@kai, 997101, 1, 1, '510', 1, 14500, 14500, 14500, 0, 0, 100, 100, 0)", 0, New SqlParameter("@kai", C_KAI))))
+        Dim msgs As List(Of String)
+        Using f As New DepositEntryForm()
+            f.Show()
+            Application.DoEvents()
+            Dim tok As TextBox = Ctl(Of TextBox)(f, "txtTokskCd")
+            tok.Text = "ZT71G"
+            tok.Modified = True
+            Invoke(f, "txtTokskCd_KeyDown", tok, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Dim tan As TextBox = Ctl(Of TextBox)(f, "txtTanCd")
+            tan.Text = "9999"
+            tan.Modified = True
+            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            '売上伝票指定：出た一覧の1行目をマウスで選んで OK
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is ReceiptSelectForm AndAlso x.Visible)
+                        If dlg Is Nothing Then Return
+                        t.Stop()
+                        Dim spd As FpSpread = Ctl(Of FpSpread)(dlg, "ResultSpread")
+                        Dim rect As Drawing.Rectangle = spd.GetCellRectangle(0, 0, 0, 1)
+                        GetType(FpSpread).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(spd,
+                            New Object() {New MouseEventArgs(MouseButtons.Left, 1, rect.X + rect.Width \ 2, rect.Y + rect.Height \ 2, 0)})
+                        Invoke(dlg, "SubOkSyori")
+                    End Sub
+                t.Start()
+                Invoke(f, "btnUriDenSelect_Click", Nothing, EventArgs.Empty)
+            End Using
+            Application.DoEvents()
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        Assert.DoesNotContain(msgs, Function(m) m IsNot Nothing AndAlso m.Contains("通常は"))
+
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.DATA_NO, B.DENKU_CD, B.KIN FROM D71_NYUKN_HD H INNER JOIN D72_NYUKN_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = 'ZT71G' ORDER BY B.LINE_NO", ds, "D71", New SqlParameter("@kai", C_KAI))
+        Dim rows As List(Of String) = ds.Tables("D71").Rows.Cast(Of DataRow).Select(Function(r) r("DENKU_CD").ToString.Trim & ":" & CDec(r("KIN")).ToString("0")).ToList()
+        Assert.Equal(New List(Of String) From {"610:15000", "61B:-500"}, rows)
+        FK01.gcnnMain.ExecuteAdapter("SELECT NYUKN_DATA_NO, KESI_KIN FROM D16_URI_KESI WHERE KAISYA_CD = @kai AND DATA_NO = 997101", ds, "D16", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(1, ds.Tables("D16").Rows.Count)
+        Assert.Equal(CInt(ds.Tables("D71").Rows(0)("DATA_NO")), CInt(ds.Tables("D16").Rows(0)("NYUKN_DATA_NO")))
+        Assert.Equal(14500D, CDec(ds.Tables("D16").Rows(0)("KESI_KIN")))
     End Sub
 
     ''' <summary>
