@@ -167,4 +167,32 @@ Public Class D31Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub F5_NewPurchase_DisplayStartedWithDataNoShowsIt()
+        AddMasters()
+        SaveNewPurchase()
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO, DEN_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", ds, "D31",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR)))
+        '109 仕入参照の伝票表示（F10）が FkHb_D31S.exe に渡す起動引数（参照 0・データNo）で 011 を開く：入力なしでその伝票を出す
+        Dim saved As String() = FK01.gstrAddParam
+        Try
+            FK01.gstrAddParam = New String() {"", "0", CStr(ds.Tables("D31").Rows(0)("DATA_NO"))}
+            Using f As New PurchaseHistoryForm()
+                Dim msgs As List(Of String) = WithMessages(Nothing, Sub()
+                                                                        f.Show()
+                                                                        Application.DoEvents()
+                                                                    End Sub, Sub(texts)
+                                                                             End Sub)
+                Assert.Empty(msgs)
+                Assert.Equal(CStr(ds.Tables("D31").Rows(0)("DEN_NO")).Trim, Ctl(Of Ctl_GcColorText)(f, "txtDenNo").Text.Trim)
+                Assert.Equal(C_SIR, Ctl(Of Label)(f, "lblSirskCd").Text.Trim)
+                Dim sh As SheetView = CType(f.GetType().GetProperty("spd1_Main", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SheetView)
+                Assert.Equal(2, sh.RowCount)
+            End Using
+        Finally
+            FK01.gstrAddParam = saved
+        End Try
+    End Sub
+
 End Class
