@@ -187,6 +187,11 @@ Namespace FarPoint.Win.Spread.CellType
             Return CDbl(d)
         End Function
 
+        Friend Function ToCellValue(value As Object) As Object
+            Dim d As Decimal
+            Return If(ToDecimal(value, d), Box(d), value)
+        End Function
+
         Friend Overrides Function IsValid(text As String) As Boolean
             If String.IsNullOrWhiteSpace(text) Then Return True
             Dim d As Decimal

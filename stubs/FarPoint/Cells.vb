@@ -72,6 +72,9 @@ Namespace FarPoint.Win.Spread
 
         Public Sub SetValue(r As Integer, c As Integer, v As Object)
             If v Is DBNull.Value Then v = Nothing
+            ' a number cell holds a number set in code as its own kind (Double, or Decimal for currency)
+            Dim nt = If(Kind = AreaKind.Data AndAlso v IsNot Nothing AndAlso Not TypeOf v Is String, TryCast(Resolve(r, c).CellType, NumberCellType), Nothing)
+            If nt IsNot Nothing Then v = nt.ToCellValue(v)
             Store.Get(r, c).Value = v
             If Kind = AreaKind.Data Then Sheet.WriteBack(r, c, v)
         End Sub
