@@ -138,7 +138,13 @@ Partial Public Class LotSlipEntryForm
             lblKanseihinNm.Text = ""
 
             ' The screen starts in key-entry mode.
-            SubModeKeyInp()               'モードをキー入力可に
+            '起動元画面ハンドル（追加引数1）、追加引数2にデータNoがあれば伝票の参照から（FkHb_D61S.exe）クイック表示、なければ伝票Noの入力から
+            If FK01.gstrAddParam.Length >= 2 AndAlso IsNumeric(FK01.gstrAddParam(1)) Then m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
+            If FK01.gstrAddParam.Length >= 3 AndAlso IsNumeric(FK01.gstrAddParam(2)) Then
+                SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))
+            Else
+                SubModeKeyInp()               'モードをキー入力可に
+            End If
 
             ' This is set last so that an early Exit Sub or an exception leaves it False.
             blnLoadOK = True

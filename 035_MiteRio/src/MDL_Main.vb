@@ -37,7 +37,7 @@ Module MDL_Main
             ' Backslash is reserved in mutex names for the Global\ and Local\ prefixes, so it is
             ' stripped. "C:\Tools" plus "Foo.exe" gives "C:ToolsFoo.exe". Copies in different
             ' folders therefore get different names and can run side by side.
-            mtxName = Replace(My.Application.Info.DirectoryPath + My.Application.Info.AssemblyName + ".exe", "\", "")
+            mtxName = Replace(System.Windows.Forms.Application.ExecutablePath, "\", "")
             'Mutexオブジェクトを作成する
             m_mutex = New System.Threading.Mutex(False, mtxName)
 
@@ -58,7 +58,7 @@ Module MDL_Main
             System.Windows.Forms.Application.EnableVisualStyles()
             System.Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
 
-            gstrPgID = C_PG_ID
+            gstrPgID = Replace(IO.Path.GetFileNameWithoutExtension(System.Windows.Forms.Application.ExecutablePath), "FkHb_", "")   'DR61 from the menu, D61S as the slips start it (FkHb_D61S.exe)
             ' On failure Finally still shows ErrMsg and releases the mutex, but FK01_Finalize is
             ' skipped.
             If FK01_Initialize(True, ErrMsg) <> RTN_OK Then GoTo Exit_Sub
