@@ -8,12 +8,8 @@ Module ExpenseListImport
         Public KikanTo As String            '期間To
         Public SirskCd As String            '仕入先コード
         Public SoukoCd As String            '倉庫コード
-        ''' <summary>
-        ''' Despite the comments on these two fields, HinCdTo is used as the lower bound of the item
-        ''' range and HinCdFr as the upper bound.
-        ''' </summary>
-        Public HinCdTo As String            '品目コードfrom
-        Public HinCdFr As String            '品目コードto
+        Public HinCdTo As String            '品目コードto
+        Public HinCdFr As String            '品目コードfrom
         Public chkHaifu_Sumi As Boolean     '配賦済み
         Public chkHaifu_Mi As Boolean       '配賦未
         Public JigyouCd As String           '事業所コード
@@ -202,8 +198,8 @@ Module ExpenseListImport
         If m_Joken.KikanTo.Trim <> "" Then strSQL.AppendLine(" H.DEN_YMD <= '" & EscapeSql(m_Joken.KikanTo.Trim) & "' AND ")
         If m_Joken.SirskCd.Trim <> "" Then strSQL.AppendLine(" H.SIRSK_CD = '" & EscapeSql(m_Joken.SirskCd.Trim) & "' AND ")
         If m_Joken.SoukoCd.Trim <> "" Then strSQL.AppendLine(" B.SOUKO_CD = '" & EscapeSql(m_Joken.SoukoCd.Trim) & "' AND ")
-        If m_Joken.HinCdTo.Trim <> "" Then strSQL.AppendLine(" B.HIN_CD >= '" & EscapeSql(m_Joken.HinCdTo.Trim) & "' AND ")
-        If m_Joken.HinCdFr.Trim <> "" Then strSQL.AppendLine(" B.HIN_CD <= '" & EscapeSql(m_Joken.HinCdFr.Trim) & "' AND ")
+        If m_Joken.HinCdFr.Trim <> "" Then strSQL.AppendLine(" B.HIN_CD >= '" & EscapeSql(m_Joken.HinCdFr.Trim) & "' AND ")
+        If m_Joken.HinCdTo.Trim <> "" Then strSQL.AppendLine(" B.HIN_CD <= '" & EscapeSql(m_Joken.HinCdTo.Trim) & "' AND ")
         ' Both boxes on means no filter. Only "allocated" on gives flag 1. Any other combination,
         ' including both off, gives flag 0.
         If Not m_Joken.chkHaifu_Sumi OrElse Not m_Joken.chkHaifu_Mi Then

@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 006 輸入経費リスト（LS44）：集計（F1）が計上済みの仕入明細ごとに配賦した関税・諸経費・その他を足し、合計行に総計を出すこと、
-''' 配賦状況のどれにもチェックが無ければ集計しないこと。
+''' 商品の範囲で絞ること、配賦状況のどれにもチェックが無ければ集計しないこと。
 ''' 画面は Main と同じく New ForeignExpenseListForm で作って表示し、条件を入れて集計ボタンの処理を呼ぶ（表示が要る：xvfb-run）。
 ''' 会社 0001 に仕入先 ZT44 と仕入伝票（データNo 990044、2明細）と配賦（D34）を作り、後で消す。
 ''' </summary>
@@ -66,6 +66,13 @@ Public Class LS44Tests
             Assert.Equal({1000D, 150D, 120D, 30D, 1300D}, row(0))
             Assert.Equal({500D, 0D, 50D, 0D, 550D}, row(1))
             Assert.Equal({1500D, 150D, 170D, 30D, 1850D}, row(2))
+            '商品の範囲 ZT02～ZT02 はその明細だけ
+            Ctl(Of Control)(f, "txtHinCdFr").Text = "ZT02"
+            Ctl(Of Control)(f, "txtHinCdTo").Text = "ZT02"
+            Assert.Empty(Search(f, True))
+            sh = Ctl(Of FpSpread)(f, "ResultSpread").ActiveSheet
+            Assert.Equal(2, sh.RowCount)
+            Assert.Equal("ZT02", sh.Cells(0, 5).Text)
         End Using
     End Sub
 
