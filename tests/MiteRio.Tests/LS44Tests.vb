@@ -66,9 +66,9 @@ Public Class LS44Tests
             Assert.Equal({1000D, 150D, 120D, 30D, 1300D}, row(0))
             Assert.Equal({500D, 0D, 50D, 0D, 550D}, row(1))
             Assert.Equal({1500D, 150D, 170D, 30D, 1850D}, row(2))
-            '商品の範囲 ZT02～ZT02 はその明細だけ
+            '商品の範囲 ZT02～ZT09 はその明細だけ
             Ctl(Of Control)(f, "txtHinCdFr").Text = "ZT02"
-            Ctl(Of Control)(f, "txtHinCdTo").Text = "ZT02"
+            Ctl(Of Control)(f, "txtHinCdTo").Text = "ZT09"
             Assert.Empty(Search(f, True))
             sh = Ctl(Of FpSpread)(f, "ResultSpread").ActiveSheet
             Assert.Equal(2, sh.RowCount)
