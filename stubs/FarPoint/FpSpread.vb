@@ -707,6 +707,7 @@ Namespace FarPoint.Win.Spread
             Dim y = If(TabStripPlacement = TabStripPlacement.Top, 0, gr.Bottom)
             Dim x = 2
             For i = 0 To mSheets.Count - 1
+                If Not mSheets(i).Visible Then Continue For ' a hidden sheet has no tab
                 Dim name = mSheets(i).SheetName
                 Dim w = TextRenderer.MeasureText(name, Font).Width + 12
                 Dim rect As New Rectangle(x, y, w, TabHeight - 1)
@@ -727,6 +728,7 @@ Namespace FarPoint.Win.Spread
             If pt.Y < y OrElse pt.Y >= y + TabHeight Then Return -1
             Dim x = 2
             For i = 0 To mSheets.Count - 1
+                If Not mSheets(i).Visible Then Continue For
                 Dim w = TextRenderer.MeasureText(mSheets(i).SheetName, Font).Width + 12
                 If pt.X >= x AndAlso pt.X < x + w Then Return i
                 x += w
