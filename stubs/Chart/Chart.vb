@@ -118,9 +118,13 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 End Using
                 ' Through a managed stream, so that the file lands where the name says as the program's
                 ' other file access reaches it (MONO_IOMAP maps its backslashes; GDI+'s own open does not).
-                Using fs As New IO.FileStream(imageFileName, IO.FileMode.Create)
-                    bmp.Save(fs, ImageFormat.Jpeg)
-                End Using
+                Dim ms As New IO.MemoryStream()
+                bmp.Save(ms, ImageFormat.Jpeg)
+                Dim jpg = ms.ToArray()
+                ' libgdiplus leaves the JFIF density undefined (read back as 0 dpi, on which EPPlus's AddPicture
+                ' never ends); write the screen's 96 dpi as Windows does: units 1 (dpi), X and Y density 96.
+                If jpg.Length > 18 AndAlso jpg(3) = &HE0 AndAlso jpg(13) = 0 Then jpg(13) = 1 : jpg(15) = 96 : jpg(17) = 96 : jpg(14) = 0 : jpg(16) = 0
+                IO.File.WriteAllBytes(imageFileName, jpg)
             End Using
         End Sub
 
