@@ -418,7 +418,7 @@ Partial Public Class SalesAnalysisForm
             mep.SaveAs(New FileInfo(PI_FileNm))
 
             '開く
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             MakeExcelDirect_Juni = 0
 

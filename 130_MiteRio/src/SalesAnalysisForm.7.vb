@@ -423,7 +423,7 @@ Partial Public Class SalesAnalysisForm
             Epkg.SaveAs(New System.IO.FileInfo(PI_FileNm))
 
             'エクセル表示
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             ' Reached after the pattern sheet is dropped and the book is saved to PI_FileNm. The
             ' template file itself is left unchanged.
