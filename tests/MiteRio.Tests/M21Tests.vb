@@ -36,11 +36,15 @@ Public Class M21Tests
         Next
         Using f As New FRM_M21_001()
             f.Show()
-            Application.DoEvents()
+            Dim bw = CType(f.GetType().GetProperty("bgWorkerHyoji", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
+            Dim sw0 As Stopwatch = Stopwatch.StartNew()
+            Do    '起動時の一覧の読み込みが終わるまで待つ
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Loop While (bw.IsBusy OrElse Not f.Enabled) AndAlso sw0.Elapsed.TotalSeconds < 20
             Ctl(Of Control)(f, "cboTaisyo").GetType().GetProperty("SelectedIndex").SetValue(Ctl(Of Control)(f, "cboTaisyo"), 16) '単位
             Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "btnHyoji_Click", Nothing, EventArgs.Empty),
                 Sub(texts)
-                    Dim bw = CType(f.GetType().GetProperty("bgWorkerHyoji", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
                     Dim sw As Stopwatch = Stopwatch.StartNew()
                     Do
                         Application.DoEvents()
