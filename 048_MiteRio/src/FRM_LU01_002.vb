@@ -322,12 +322,8 @@ Partial Public Class FRM_LU01_002
     End Function
 
     Private Sub btnHozon_Click(sender As Object, e As EventArgs) Handles btnHozonNamae.Click, btnHozonUwagaki.Click, btnHozonSakujo.Click
-        Select Case True
-            Case sender Is btnHozonNamae : HozonNamae(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf SaveJoken)
-            Case sender Is btnHozonUwagaki : HozonUwagaki(C_MSGBOX_TITLE, cboJoken, AddressOf SaveJoken)
-            Case Else : HozonSakujo(C_MSGBOX_TITLE, cboJoken, m_defaultJoken, AddressOf LoadDefaultJoken)
-        End Select
-        SetHozonBtn(cboJoken, m_defaultJoken, btnHozonUwagaki, btnHozonSakujo)
+        HozonBtnClick(sender, C_MSGBOX_TITLE, cboJoken, m_defaultJoken, btnHozonNamae, btnHozonUwagaki, btnHozonSakujo,
+                      AddressOf SaveJoken, AddressOf LoadDefaultJoken)
     End Sub
 #End Region
 

@@ -28,6 +28,18 @@ Public NotInheritable Class JokenDialogCom
         Return PI_Box.Value.Value.ToString(Globalization.CultureInfo.InvariantCulture)
     End Function
 
+    ''' <summary>名前を付けて保存・上書保存・削除のうち押されたボタン（PI_Sender）の処理をし、ボタンの使える・使えないを直す</summary>
+    Public Shared Sub HozonBtnClick(ByVal PI_Sender As Object, ByVal PI_Title As String, ByVal PI_Joken As Ctl_GcColorCombo, ByVal PI_Default As List(Of String),
+                                    ByVal PI_Namae As Button, ByVal PI_Uwagaki As Button, ByVal PI_Sakujo As Button,
+                                    ByVal PI_Save As JokenListFormBase.JokenSetter, ByVal PI_Load As JokenListFormBase.JokenSetter)
+        Select Case True
+            Case PI_Sender Is PI_Namae : HozonNamae(PI_Title, PI_Joken, PI_Default, PI_Save)
+            Case PI_Sender Is PI_Uwagaki : HozonUwagaki(PI_Title, PI_Joken, PI_Save)
+            Case Else : HozonSakujo(PI_Title, PI_Joken, PI_Default, PI_Load)
+        End Select
+        SetHozonBtn(PI_Joken, PI_Default, PI_Uwagaki, PI_Sakujo)
+    End Sub
+
     ''' <summary>既定の条件は名前を付けて保存だけ、保存した条件は上書保存・削除もできる</summary>
     Public Shared Sub SetHozonBtn(ByVal PI_Joken As Ctl_GcColorCombo, ByVal PI_Default As List(Of String), ByVal PI_Uwagaki As Button, ByVal PI_Sakujo As Button)
         Dim blnUser As Boolean = Not FK12_Joken.CheckIsDefaultJoken(PI_Joken.SelectedItem.Text, PI_Default)
