@@ -1,0 +1,114 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 115 請求書（DL18）：締切日で請求先を検索（F1）すると、前月残高・入金・繰越・売上・今回残高が一覧に並ぶこと。
+''' 締切日の無い検索と、正・控のどちらも選ばない発行（F10）は断ること。発行（F10）そのものはプリンタの無い端末では
+''' プレビューでも何も出さない（CheckZenkaiPritner が空の名前を返し、その面は飛ばされる）ので、ここでは試さない。
+''' 画面は Main と同じく New FRM_DL18_001 で作って表示する（表示が要る：xvfb-run）。
+''' 会社 0001 に月末締の請求先 ZTD18 と 10 月末締（売上）・11 月末締（売上・入金）の請求累積を作り、後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class DL18Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+
+    Public Sub New()
+        MyBase.New("DL18", C_KAI, "ZT18", "ZTPC18", "請求書")
+        FK01.gstrMyTmpDirNm = m_dir
+        Ins("M32_TOKSK", "TOKSK_CD,SEQSK_CD,TOKSK_NM1,TOKSK_NM2,TOKSK_RM,SIME_TYPE,SIME_YMD1,SIYO_KBN,GENKAKE_FL,SEK_PRN_FL,SEIQ_FL,JIGYOU_CD,SEIQ_SIM_YMD,NYUKIN_GRP_KBN,CNTER",
+            "ZTD18", "ZTD18", "Ｚ請求先", "", "Ｚ請求", 0, 99, 1, 1, 1, 0, "0001", "20261099", "", 0)
+        Ins("R12_SEIQ", "SEIQ_YMD,SEQSK_CD,TOKSK_CD,DENKU_CD,DEN_BNR_CD,KEIJO_FL,DATA_NO,ZEIOFF,IKKATUZEI,ZEI",
+            "20261199", "ZTD18", "ZTD18", "510", "5", 1, 991801, 120000D, 12000D, 0D)
+        Ins("R12_SEIQ", "SEIQ_YMD,SEQSK_CD,TOKSK_CD,DENKU_CD,DEN_BNR_CD,KEIJO_FL,DATA_NO,ZEIOFF,IKKATUZEI,ZEI",
+            "20261199", "ZTD18", "ZTD18", "610", "6", 1, 991802, -30000D, 0D, 0D)
+        Ins("R12_SEIQ", "SEIQ_YMD,SEQSK_CD,TOKSK_CD,DENKU_CD,DEN_BNR_CD,KEIJO_FL,DATA_NO,ZEIOFF,IKKATUZEI,ZEI",
+            "20261099", "ZTD18", "ZTD18", "510", "5", 1, 991803, 20000D, 2000D, 0D)
+    End Sub
+
+    Private Shared Sub Ins(ByVal PI_Tbl As String, ByVal PI_Cols As String, ByVal ParamArray PI_Vals() As Object)
+        Dim prms As New List(Of SqlParameter) From {New SqlParameter("@p0", C_KAI)}
+        For i As Integer = 0 To PI_Vals.Length - 1
+            prms.Add(New SqlParameter("@p" & (i + 1), PI_Vals(i)))
+        Next
+        Dim sql As String = "INSERT INTO " & PI_Tbl & " (KAISYA_CD," & PI_Cols & ") VALUES (" &
+                            String.Join(",", prms.Select(Function(p) p.ParameterName)) & ")"
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, prms.ToArray))
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        For Each s As String In New String() {"DELETE FROM R12_SEIQ WHERE KAISYA_CD = @kai AND SEQSK_CD = 'ZTD18'",
+                                              "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'",
+                                              "DELETE FROM WDL18_SEIQ WHERE KAISYA_CD = @kai AND TANID = 'ZT18'",
+                                              "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
+                                              "DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'"}
+            FK01.gcnnMain.RunSql(s, 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じる</summary>
+    Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
+        Dim msgs As New List(Of String)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                        Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                        msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                    Next
+                End Sub
+            t.Start()
+            PI_Action()
+        End Using
+        Return msgs
+    End Function
+
+    ''' <summary>画面を出して締切日 2026/11/30・請求先 ZTD18・正だけを入れる（前回締の請求先に限らず、事業所は問わない）</summary>
+    Private Shared Function Open() As FRM_DL18_001
+        Dim f As New FRM_DL18_001()
+        f.Show()
+        Application.DoEvents()
+        Ctl(Of Ctl_GcColorDate)(f, "txtSimeDate").Text = "20261130"
+        Ctl(Of Control)(f, "txtSeqskCdFr").Text = "ZTD18"
+        Ctl(Of CheckBox)(f, "chkOnlyPreSimeToksk").Checked = False
+        Ctl(Of Ctl_GcColorCombo)(f, "cboJigyou").SelectedIndex = 0
+        Ctl(Of CheckBox)(f, "chkInsatuOn_Sei").Checked = True
+        Ctl(Of CheckBox)(f, "chkInsatuOn_Hikae").Checked = False
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Search_ListsTheBillingCustomerWithItsBalances()
+        Using f As FRM_DL18_001 = Open()
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            Assert.Equal(1, sh.RowCount)
+            Dim vals As List(Of String) = Enumerable.Range(0, 11).Select(Function(c) sh.Cells(0, c).Text.Trim).ToList()
+            Assert.Equal(New String() {"ZTD18", "Ｚ請求先", "", "22,000", "30,000", "-8,000", "120,000", "12,000", "132,000", "124,000", "未発行"}, vals)
+            Assert.True(f.btnF10.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SearchWithoutClosingDate_AndIssueWithNeitherCopy_AreRefused()
+        Using f As FRM_DL18_001 = Open()
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Ctl(Of CheckBox)(f, "chkInsatuOn_Sei").Checked = False
+            Assert.Contains("出力で「正」か「控」のどちらかをチェックONにしてください", Run(f, Sub() f.btnF10.PerformClick()))
+            Ctl(Of Ctl_GcColorDate)(f, "txtSimeDate").Text = ""
+            Assert.Contains("締切日を入力してください", Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.False(f.btnF10.Enabled)
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT SEIQ_FL FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'", ds, "T", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(0, CInt(ds.Tables("T").Rows(0)("SEIQ_FL")))
+    End Sub
+
+End Class
