@@ -1,0 +1,117 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Reflection
+Imports FarPoint.Win.Spread
+Imports OfficeOpenXml
+Imports Xunit
+
+''' <summary>
+''' 117 海外文書(発注)（DL46）：未発行の海外発注を検索（F1）し、エクセル（F11）でひな形 FkHb_ListFmtDL46_海外文書(発注).xlsx から
+''' 発注ごとのブック「PURCHASE ORDER(仕入先_発注No).xlsx」を作り、海外発行フラグ（D21_HTU_HD.DENHA_GAI_FL）を立てること。
+''' 何も選ばないエクセルは断ること。画面は New FRM_DL46_001 で作って表示する（表示が要る：xvfb-run）。
+''' 会社 0001 に海外の仕入先 ZT46S と 2 明細の発注 994601 を作り、後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class DL46Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+    Private Const C_HDATA_NO As Integer = 994601
+
+    Public Sub New()
+        MyBase.New("DL46", C_KAI, "ZT46", "ZTPC46", "海外文書(発注)")
+        FK01.gstrMyTmpDirNm = m_dir
+        FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(DL46Tests).Assembly.Location)
+        Sql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, ADR1, GAIKOKU_FL, CNTER) VALUES (@kai, 'ZT46S', 'ZT46S', 'ZT Trading', 'ZT Trading', '1 Harbor Rd', 1, 0)")
+        Sql("INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, DEN_YMD, SIRSK_CD, SIRSK_NM1, TAN_CD, DENHA_GAI_FL, CHG_YMD, CNTER) " &
+            "VALUES (@kai, @no, @no, '20261210', 'ZT46S', 'ZT Trading', '9999', 0, GETDATE(), 0)", New SqlParameter("@no", C_HDATA_NO))
+        For Each m As Object() In New Object()() {New Object() {1, "ZT46H1", "Widget A", 10D, 2.5D, 25D}, New Object() {2, "ZT46H2", "Widget B", 4D, 12D, 48D}}
+            Sql("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANI_NM, GAI_TANKA, GAI_KIN, G_TANKA_FL, CNTER) " &
+                "VALUES (@kai, @no, @seq, @seq, '310', @hin, @nm, @sur, 'pcs', @tanka, @kin, 0, 0)",
+                New SqlParameter("@no", C_HDATA_NO), New SqlParameter("@seq", m(0)), New SqlParameter("@hin", m(1)), New SqlParameter("@nm", m(2)),
+                New SqlParameter("@sur", m(3)), New SqlParameter("@tanka", m(4)), New SqlParameter("@kin", m(5)))
+        Next
+    End Sub
+
+    Private Shared Sub Sql(ByVal PI_Sql As String, ByVal ParamArray PI_Prms() As SqlParameter)
+        Dim prms As New List(Of SqlParameter)(PI_Prms)
+        prms.Add(New SqlParameter("@kai", C_KAI))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(PI_Sql, 0, prms.ToArray)))
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        For Each s As String In New String() {"DELETE FROM D22_HTU_BD WHERE KAISYA_CD = @kai AND HDATA_NO = " & C_HDATA_NO,
+                                              "DELETE FROM D21_HTU_HD WHERE KAISYA_CD = @kai AND HDATA_NO = " & C_HDATA_NO,
+                                              "DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = 'ZT46S'",
+                                              "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
+                                              "DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'"}
+            FK01.gcnnMain.RunSql(s, 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じる</summary>
+    Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
+        Dim msgs As New List(Of String)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                        Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                        msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                    Next
+                End Sub
+            t.Start()
+            PI_Action()
+        End Using
+        Return msgs
+    End Function
+
+    ''' <summary>画面を出して仕入先 ZT46S の未発行の発注を検索する</summary>
+    Private Shared Function OpenAndSearch() As FRM_DL46_001
+        Dim f As New FRM_DL46_001()
+        f.Show()
+        Application.DoEvents()
+        Ctl(Of Control)(f, "txtSirskCd").Text = "ZT46S"
+        Ctl(Of CheckBox)(f, "chkPreview").Checked = False
+        Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Search_F11_WritesThePurchaseOrderBookAndSetsTheIssuedFlag()
+        Using f As FRM_DL46_001 = OpenAndSearch()
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            Assert.Equal(1, sh.RowCount)
+            sh.ClearSelection()
+            sh.AddSelection(0, 0, 1, sh.ColumnCount)
+            Assert.Equal(New String() {"出力しました"}, Run(f, Sub() f.btnF11.PerformClick()).ToArray)
+        End Using
+        Dim cells As List(Of String)
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "PURCHASE ORDER(ZT Trading_発注No" & C_HDATA_NO & ").xlsx")))
+            cells = pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim).ToList()
+        End Using
+        Assert.DoesNotContain(cells, Function(v) v.StartsWith("**"))
+        Assert.Contains("PO " & C_HDATA_NO, cells)
+        Assert.Contains("ZT Trading", cells)
+        Assert.Contains("Widget B", cells)
+        Assert.Contains("48", cells)                       '2 明細目の金額
+        Assert.Contains("73", cells)                       '合計金額
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT DENHA_GAI_FL FROM D21_HTU_HD WHERE KAISYA_CD = @kai AND HDATA_NO = " & C_HDATA_NO, ds, "T", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("DENHA_GAI_FL")))
+    End Sub
+
+    <Fact>
+    Public Sub F11_WithNothingSelected_IsRefused()
+        Using f As FRM_DL46_001 = OpenAndSearch()
+            Ctl(Of FpSpread)(f, "spdBody").ActiveSheet.ClearSelection()
+            Assert.Contains("出力対象データが選択されていません　一覧から出力したいデータを選択してください", Run(f, Sub() f.btnF11.PerformClick()))
+        End Using
+        Assert.Empty(Directory.GetFiles(m_dir, "PURCHASE*"))
+    End Sub
+
+End Class
