@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 135 商品在庫一覧表（LZ11）：期間・倉庫・商品で集計（F1）すると、商品ごとに前残・入庫・出庫・残が並び、印刷（F10、プレビュー）で
-''' ひな形 FkHb_ListFmtLZ11_商品在庫一覧表.xlsx に同じ数量が書かれること。在庫開始日より前の期間は断ること。
+''' ひな形 FkHb_ListFmtLZ11_商品在庫一覧表.xlsx に同じ数量が書かれること。エクセル（F11）は一覧を在庫一覧表.xlsx に書くこと。在庫開始日より前の期間は断ること。
 ''' 画面は New FRM_LZ11_001 で作って表示する（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
 ''' 会社 0001 に倉庫 ZTW11・商品 ZTH11 と開始在庫 10、12 月の仕入 6・売上 -4 の入出庫を作り、後で消す。
 ''' </summary>
@@ -51,14 +51,24 @@ Public Class LZ11Tests
         Next
     End Sub
 
-    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じる</summary>
+    ''' <summary>
+    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ、保存先のダイアログは示されたファイル名
+    ''' （一時フォルダの帳票名）のまま「保存」する
+    ''' </summary>
     Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
         Dim msgs As New List(Of String)
+        Dim handled As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick,
                 Sub()
                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                            Continue For
+                        End If
                         If TypeOf frm Is FRM_COM01_Preview Then
                             msgs.Add("(preview)")
                             CType(frm, FRM_COM01_Preview).ExcelOutDirect()
@@ -107,6 +117,22 @@ Public Class LZ11Tests
             Dim row As Integer = ws.Cells.First(Function(c) CStr(c.Text).Trim = "ZTH11").Start.Row
             Assert.Equal(New String() {"Ｚ在庫品", "10", "6", "4", "0", "12"},
                          {ws.Cells(row, 3).Text, ws.Cells(row, 9).Text, ws.Cells(row, 10).Text, ws.Cells(row, 11).Text, ws.Cells(row, 12).Text, ws.Cells(row, 13).Text})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheListIntoABook()
+        Using f As FRM_LZ11_001 = Open("20261201")
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            '保存のあと開くブックは xdg-open に渡る（ここでは何も答えない）
+            Assert.Empty(Run(f, Sub() f.btnF11.PerformClick()))
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "在庫一覧表.xlsx")))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Assert.Equal("在庫一覧表", ws.Cells("A1").Text)
+            Assert.Contains("期間：2026/12/01～2026/12/31", ws.Cells("A2").Text)
+            Assert.Equal(New String() {"ZTH11", "Ｚ在庫品", "12"}, {ws.Cells("A7").Text, ws.Cells("B7").Text, ws.Cells("G7").Text})    '残高数量
+            Assert.Equal("12", ws.Cells("G8").Text)
         End Using
     End Sub
 
