@@ -10,7 +10,7 @@ Imports Xunit
 ''' <summary>
 ''' 136 予定在庫一覧表（LZ16）：倉庫・商品で集計（F1）すると、商品ごとに現在庫・発注残（発注－入荷）・受注残（受注－出荷）と
 ''' 予定在庫（現在庫＋発注残－受注残）・適正在庫との過不足が並び、印刷（F10、プレビュー）でひな形 FkHb_ListFmtLZ16_予定在庫一覧表.xlsx に同じ数量が書かれること。
-''' 倉庫 2 を空けて倉庫 3 を指定する集計は断ること。画面は Main と同じく New FRM_LZ16_001 で作って表示する（表示が要る：xvfb-run）。
+''' エクセル（F11）は一覧を予定在庫一覧表.xlsx に書くこと。倉庫 2 を空けて倉庫 3 を指定する集計は断ること。画面は Main と同じく New FRM_LZ16_001 で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に倉庫 ZTW16・商品 ZTH16（適正在庫 15）、開始在庫 10、発注 994601（8、入荷済み 3）、受注 994602（6、出荷済み 2）を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -63,14 +63,24 @@ Public Class LZ16Tests
         Next
     End Sub
 
-    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じる</summary>
+    ''' <summary>
+    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ、保存先のダイアログは示されたファイル名
+    ''' （一時フォルダの帳票名）のまま「保存」する
+    ''' </summary>
     Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
         Dim msgs As New List(Of String)
+        Dim handled As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick,
                 Sub()
                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                            Continue For
+                        End If
                         If TypeOf frm Is FRM_COM01_Preview Then
                             msgs.Add("(preview)")
                             CType(frm, FRM_COM01_Preview).ExcelOutDirect()
@@ -115,6 +125,21 @@ Public Class LZ16Tests
             Assert.DoesNotContain(ws.Cells, Function(c) c.Value IsNot Nothing AndAlso CStr(c.Text).StartsWith("**"))
             Dim row As Integer = ws.Cells.First(Function(c) CStr(c.Text).Trim = "ZTH16").Start.Row
             Assert.Equal(New String() {"Ｚ在庫品", "10", "5", "4", "11", "15", "-4"}, Enumerable.Range(3, 7).Select(Function(c) ws.Cells(row, c).Text.Trim).ToArray)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheListIntoABook()
+        Using f As FRM_LZ16_001 = Open()
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            '保存のあと開くブックは xdg-open に渡る
+            Assert.Empty(Run(f, Sub() f.btnF11.PerformClick()))
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "予定在庫一覧表.xlsx")))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Assert.Equal("予定在庫一覧表", ws.Cells("A1").Text)
+            Assert.Equal(New String() {"ZTH16", "Ｚ在庫品", "10", "5", "4", "11", "15", "-4"}, Enumerable.Range(1, 8).Select(Function(c) ws.Cells(6, c).Text).ToArray)
+            Assert.Equal("Ｚ倉庫 計", ws.Cells("B7").Text)
         End Using
     End Sub
 
