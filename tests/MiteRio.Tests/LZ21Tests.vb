@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 137 商品損益一覧表（LZ21）：基準日の期間と商品で集計（F1）すると、商品ごとに繰越・仕入・売上・残高と売上原価・損益・利益率が並び、
-''' 印刷（F10、プレビュー）でひな形 FkHb_ListFmtLZ21_商品損益一覧表.xlsx に同じ値が書かれること。在庫開始日より前の期間は断ること。
+''' 印刷（F10、プレビュー）でひな形 FkHb_ListFmtLZ21_商品損益一覧表.xlsx に同じ値が書かれること。エクセル（F11）は一覧を損益一覧表.xlsx に書くこと。在庫開始日より前の期間は断ること。
 ''' 画面は Main と同じく New FRM_LZ21_001 で作って表示する（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
 ''' 会社 0001 に倉庫 ZTW21・商品 ZTH21 と開始在庫 10、12 月の仕入 992101（6 個 600）・売上 992102（4 個 800）とその入出庫を作り、後で消す。
 ''' </summary>
@@ -59,14 +59,24 @@ Public Class LZ21Tests
         Next
     End Sub
 
-    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じる</summary>
+    ''' <summary>
+    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ、保存先のダイアログは示されたファイル名
+    ''' （一時フォルダの帳票名）のまま「保存」する
+    ''' </summary>
     Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
         Dim msgs As New List(Of String)
+        Dim handled As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick,
                 Sub()
                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                            Continue For
+                        End If
                         If TypeOf frm Is FRM_COM01_Preview Then
                             msgs.Add("(preview)")
                             CType(frm, FRM_COM01_Preview).ExcelOutDirect()
@@ -114,6 +124,23 @@ Public Class LZ21Tests
             Dim row As Integer = ws.Cells.First(Function(c) CStr(c.Text).Trim = "ZTH21").Start.Row
             Assert.Equal(New String() {"Ｚ在庫品", "標準原価", "10", "6", "4", "0", "12", "600", "200", "25.0"}, Enumerable.Range(3, 10).Select(Function(c) ws.Cells(row, c).Text.Trim).ToArray)
             Assert.Equal("800", ws.Cells(row + 2, 7).Text)                 '売上金額
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheListIntoABook()
+        Using f As FRM_LZ21_001 = Open("20261201")
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            '保存のあと開くブックは xdg-open に渡る
+            Assert.Empty(Run(f, Sub() f.btnF11.PerformClick()))
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "損益一覧表.xlsx")))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Assert.Equal("損益一覧表", ws.Cells("A1").Text)
+            Dim row As Integer = ws.Cells.First(Function(c) CStr(c.Text).Trim = "ZTH21").Start.Row
+            Dim vals As List(Of String) = Enumerable.Range(1, ws.Dimension.End.Column).Select(Function(c) ws.Cells(row, c).Text.Trim).ToList()
+            '金額の列：繰越 0・仕入 600・売上 800・入出庫等 0・残高 0、売上原価 600・損益 200・利益率 25.0
+            Assert.Equal(New String() {"ZTH21", "Ｚ在庫品", "標準原価", "0", "600", "800", "0", "0", "600", "200", "25.0"}, vals.ToArray)
         End Using
     End Sub
 
