@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 129 得意先元帳（LU31）：期間と請求先で集計（F1）すると、請求先ごとのシートに前残・売上明細・残高が並び、印刷（F10、プレビュー）で
-''' ひな形 FkHb_ListFmtLU31_得意先元帳.xlsx に同じ明細と残高が書かれること。期間の無い集計は断ること。
+''' ひな形 FkHb_ListFmtLU31_得意先元帳.xlsx に同じ明細と残高が書かれること。エクセル（F11）は同じ元帳を得意先元帳.xlsx に書くこと。期間の無い集計は断ること。
 ''' 画面は Main と同じく New FRM_LU31_001 で作って表示する（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
 ''' 会社 0001 に得意先 ZTU31（期首残 50,000）、期間前の売上累積 3,300、期間内の売上伝票 993111（10,000＋税 1,000）を作り、後で消す。
 ''' </summary>
@@ -57,14 +57,24 @@ Public Class LU31Tests
         Next
     End Sub
 
-    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じる</summary>
+    ''' <summary>
+    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ、保存先のダイアログは示されたファイル名
+    ''' （一時フォルダの帳票名）のまま「保存」する
+    ''' </summary>
     Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
         Dim msgs As New List(Of String)
+        Dim handled As New HashSet(Of Form)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick,
                 Sub()
                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                            Continue For
+                        End If
                         If TypeOf frm Is FRM_COM01_Preview Then
                             msgs.Add("(preview)")
                             CType(frm, FRM_COM01_Preview).ExcelOutDirect()
@@ -120,6 +130,23 @@ Public Class LU31Tests
         Assert.Contains("53,300", cells)
         Assert.Contains("64,300", cells)
         Assert.Contains(cells, Function(v) v.Contains("期間: 2026/12/01～2026/12/31"))
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheListIntoABook()
+        Using f As FRM_LU31_001 = Open()
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            '保存のあと開くブックは xdg-open に渡る
+            Assert.Empty(Run(f, Sub() f.btnF11.PerformClick()))
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "得意先元帳.xlsx")))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Assert.Equal("得意先元帳", ws.Cells("A1").Text)
+            Assert.Contains("期間: 2026/12/01～2026/12/31", ws.Cells("A2").Text)
+            Assert.Equal("53,300", ws.Cells("L8").Text)                            '繰越
+            Assert.Equal(New String() {"993111", "売上510", "Ｚ売上品", "4", "個", "2,500.00", "10,000"}, {"A10", "B10", "C10", "F10", "G10", "H10", "I10"}.Select(Function(a) ws.Cells(a).Text).ToArray)
+            Assert.Equal(New String() {"＊　Ｚ得意計　＊", "64,300"}, {ws.Cells("C14").Text, ws.Cells("L14").Text})
+        End Using
     End Sub
 
     <Fact>
