@@ -9,6 +9,7 @@ Imports Xunit
 ''' <summary>
 ''' 131 合計集計表（LU42）：売上を得意先で集計し、選んだ項目（純売上額・売上数量）をエクセル（F10）でひな形
 ''' FkHb_ListFmtLU42_合計集計表.xlsx の合計表に得意先ごとの行と合計行として書くこと。集計項目を上から選ばない指定は断ること。
+''' 帳票種類の追加は設定を帳票種類名と共に運用設定（C15_UNYO）に保存し、同じ名前の追加は断ること。
 ''' 画面は Main と同じく New TotalSummaryForm で作って表示する（表示が要る：xvfb-run）。保存先のダイアログは示されたファイル名で「保存」する。
 ''' 会社 0001 に得意先 ZTA42・ZTB42 と 2098 年 11 月の売上（ZTA42 に 2 件 12,000・8,000、ZTB42 に 1 件 5,000）を作り、後で消す。
 ''' </summary>
@@ -17,11 +18,15 @@ Public Class LU42Tests
     Inherits ProgramTestBase
 
     Private Const C_KAI As String = "0001"
+    Private m_maxNo As Object                 '帳票種類の最新の管理番号（C15_UNYO の JokenMaxNo、無ければ DBNull）。Cleanup で戻す
 
     Public Sub New()
         MyBase.New("LU42", C_KAI, "ZT42", "ZTPC42", "合計集計表")
         FK01.gstrMyTmpDirNm = m_dir
         FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(LU42Tests).Assembly.Location)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND UNYO_KEY = 'JokenMaxNo'", ds, "T", New SqlParameter("@kai", C_KAI))
+        m_maxNo = If(ds.Tables("T").Rows.Count = 0, CObj(DBNull.Value), ds.Tables("T").Rows(0)("UNYO_VAL"))
         For Each cd As String In New String() {"ZTA42", "ZTB42"}
             Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIYO_KBN, CNTER) VALUES (@kai, @cd, @cd, @nm, @cd, 1, 0)",
                 New SqlParameter("@cd", cd), New SqlParameter("@nm", "名" & cd))
@@ -42,6 +47,18 @@ Public Class LU42Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
+        'このテストが保存した帳票種類（名前が ZT で始まる）の設定をすべて消し、管理番号を戻す
+        FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND LEFT(UNYO_KEY, 6) IN " &
+                             "(SELECT LEFT(UNYO_KEY, 6) FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND UNYO_KEY LIKE '%JokenNm' AND UNYO_VAL LIKE 'ZT%')",
+                             0, New SqlParameter("@kai", C_KAI))
+        If m_maxNo IsNot Nothing Then
+            If IsDBNull(m_maxNo) Then
+                FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND UNYO_KEY = 'JokenMaxNo'", 0, New SqlParameter("@kai", C_KAI))
+            Else
+                FK01.gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = @v WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND UNYO_KEY = 'JokenMaxNo'", 0,
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@v", m_maxNo))
+            End If
+        End If
         For Each s As String In New String() {"DELETE FROM D12_URI_BD WHERE KAISYA_CD = @kai AND DATA_NO BETWEEN 994201 AND 994203",
                                               "DELETE FROM D11_URI_HD WHERE KAISYA_CD = @kai AND DATA_NO BETWEEN 994201 AND 994203",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD IN ('ZTA42', 'ZTB42')",
@@ -121,6 +138,45 @@ Public Class LU42Tests
             Assert.Equal(New String() {"集計項目は上から選択してください"}, Run(f, Sub() f.btnF10.PerformClick()).ToArray)
         End Using
         Assert.False(File.Exists(Path.Combine(m_dir, "ZT合計.xlsx")))
+    End Sub
+
+    ''' <summary>帳票種類「ZT合計」の保存した設定（キーの管理番号を除いた名前 → 値）</summary>
+    Private Shared Function Saved() As Dictionary(Of String, String)
+        Dim ds As New DataSet
+        Assert.True(CInt(FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_KEY, UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND LEFT(UNYO_KEY, 6) IN " &
+                                                      "(SELECT LEFT(UNYO_KEY, 6) FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND UNYO_KEY LIKE '%JokenNm' AND UNYO_VAL = 'ZT合計')",
+                                                      ds, "T", New SqlParameter("@kai", C_KAI))) >= 0)     '0 件は 15
+        Return ds.Tables("T").Rows.Cast(Of DataRow).ToDictionary(Function(r) CStr(r("UNYO_KEY")).Substring(6), Function(r) CStr(r("UNYO_VAL")).Trim)
+    End Function
+
+    <Fact>
+    Public Sub Add_SavesTheReportDefinition()
+        Using f As TotalSummaryForm = Open()
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnJokenAdd").PerformClick()))
+            Assert.False(Ctl(Of Button)(f, "btnJokenAdd").Enabled)
+            Assert.True(Ctl(Of Button)(f, "btnJokenUpd").Enabled)
+        End Using
+        Dim st As Dictionary(Of String, String) = Saved()
+        Assert.Equal("ZT合計", st("JokenNm"))
+        Assert.Equal("0", st("TaisyoDen"))                 '売上
+        Assert.Equal("1", st("Syukei0"))                   '得意先
+        Assert.Equal("1", st("GokeiOn0"))
+        Assert.Equal(",純売上額,売上数量", st("OutputItem"))
+    End Sub
+
+    <Fact>
+    Public Sub Add_WithANameAlreadySaved_IsRefused()
+        Using f As TotalSummaryForm = Open()
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnJokenAdd").PerformClick()))
+        End Using
+        Dim before As Integer = Saved().Count
+        Using f As TotalSummaryForm = Open()
+            Assert.Equal(New String() {"既に同じ帳票種類名が登録されています。帳票種類名を変更してください"}, Run(f, Sub() Ctl(Of Button)(f, "btnJokenAdd").PerformClick()).ToArray)
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_KEY FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'LU42' AND UNYO_KEY LIKE '%JokenNm' AND UNYO_VAL = 'ZT合計'", ds, "T", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(1, ds.Tables("T").Rows.Count)
+        Assert.Equal(before, Saved().Count)
     End Sub
 
 End Class
