@@ -12,6 +12,7 @@ Imports Xunit
 ''' 120 開始在庫登録（F02）：倉庫を指定して表示（F1）すると商品ごとの開始在庫が並び、数量を直して登録（F5）すると開始在庫の行
 ''' （R31_SOUKO_HIN の DATA_NO 0）を書き直すこと。インポート（F7）はタブ区切りの Shift-JIS ファイルから開始在庫を書き、
 ''' 在庫管理しない商品を含むファイルは行を示して断り、何も書かないこと。
+''' 取消（F6）は確かめてから直した内容を捨て、何も書かないこと。
 ''' 画面は Main と同じく New OpeningStockForm で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に倉庫 ZTW02、在庫管理する商品 ZTH02・ZTH03 としない商品 ZTH09 を作り、その開始在庫と共に後で消す。
 ''' </summary>
@@ -132,6 +133,42 @@ Public Class F02Tests
         Dim st As Dictionary(Of String, Decimal()) = Stock()
         Assert.Equal(New Decimal() {15D, 3000D}, st("ZTH02"))
         Assert.Equal(7D, st("ZTH03")(0))
+    End Sub
+
+    <Fact>
+    Public Sub F6_DiscardsTheEditsWithoutWriting()
+        Using f As New OpeningStockForm()
+            f.Show()
+            Application.DoEvents()
+            Show(f)
+            Invoke(f, "ShowEditor", GridRow(f, "ZTH03"), CInt(OpeningStockForm.enmCol.StKaznSur))
+            Dim ed = CType(f.GetType().GetField("m_curEditor", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Ctl_GcColorNum)
+            ed.Value = 7D
+            ed.Modified = True
+            Invoke(f, "HideEditor", True)
+            Assert.True(f.btnF5.Enabled)
+            '「表示内容を破棄してよろしいですか？」に「はい」
+            Dim msgs As New List(Of String)
+            Dim handled As New HashSet(Of Form)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                            handled.Add(frm)
+                            msgs.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)))
+                            Dim box As Form = frm
+                            frm.BeginInvoke(New Action(Sub() box.DialogResult = DialogResult.Yes))
+                        Next
+                    End Sub
+                t.Start()
+                f.btnF6.PerformClick()
+            End Using
+            Assert.Equal(New String() {"表示内容を破棄してよろしいですか？"}, msgs.ToArray)
+            Assert.Equal(0, Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet.RowCount)
+            Assert.False(f.btnF5.Enabled)
+        End Using
+        Assert.Empty(Stock())
     End Sub
 
     ''' <summary>PI_Lines を Shift-JIS のファイルに書き、インポート（F7）の画面でそれを実行して、出たメッセージの文言を返す</summary>
