@@ -10,7 +10,7 @@ Imports Xunit
 ''' <summary>
 ''' 117 海外文書(発注)（DL46）：未発行の海外発注を検索（F1）し、エクセル（F11）でひな形 FkHb_ListFmtDL46_海外文書(発注).xlsx から
 ''' 発注ごとのブック「PURCHASE ORDER(仕入先_発注No).xlsx」を作り、海外発行フラグ（D21_HTU_HD.DENHA_GAI_FL）を立てること。
-''' 何も選ばないエクセルは断ること。画面は New FRM_DL46_001 で作って表示する（表示が要る：xvfb-run）。
+''' 詳細設定で入れた直送先は運用設定（C15_UNYO）に残り、直送先の無い発注に印字されること。何も選ばないエクセルは断ること。画面は New FRM_DL46_001 で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に海外の仕入先 ZT46S と 2 明細の発注 994601 を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -19,11 +19,15 @@ Public Class DL46Tests
 
     Private Const C_KAI As String = "0001"
     Private Const C_HDATA_NO As Integer = 994601
+    Private m_unyo As DataTable                  '詳細設定の前の DL46 の運用設定（C15_UNYO）。Cleanup で戻す
 
     Public Sub New()
         MyBase.New("DL46", C_KAI, "ZT46", "ZTPC46", "海外文書(発注)")
         FK01.gstrMyTmpDirNm = m_dir
         FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(DL46Tests).Assembly.Location)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT * FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL46'", ds, "T", New SqlParameter("@kai", C_KAI))
+        m_unyo = ds.Tables("T")
         Sql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, ADR1, GAIKOKU_FL, CNTER) VALUES (@kai, 'ZT46S', 'ZT46S', 'ZT Trading', 'ZT Trading', '1 Harbor Rd', 1, 0)")
         Sql("INSERT INTO D21_HTU_HD (KAISYA_CD, HDATA_NO, HTU_NO, DEN_YMD, SIRSK_CD, SIRSK_NM1, TAN_CD, DENHA_GAI_FL, CHG_YMD, CNTER) " &
             "VALUES (@kai, @no, @no, '20261210', 'ZT46S', 'ZT Trading', '9999', 0, GETDATE(), 0)", New SqlParameter("@no", C_HDATA_NO))
@@ -42,6 +46,15 @@ Public Class DL46Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
+        If m_unyo IsNot Nothing Then
+            FK01.gcnnMain.RunSql("DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL46'", 0, New SqlParameter("@kai", C_KAI))
+            For Each r As DataRow In m_unyo.Rows
+                Dim cols As List(Of DataColumn) = m_unyo.Columns.Cast(Of DataColumn).ToList()
+                FK01.gcnnMain.RunSql("INSERT INTO C15_UNYO (" & String.Join(",", cols.Select(Function(c) c.ColumnName)) & ") VALUES (" &
+                                     String.Join(",", cols.Select(Function(c) "@c" & c.Ordinal)) & ")", 0,
+                                     cols.Select(Function(c) New SqlParameter("@c" & c.Ordinal, r(c))).ToArray)
+            Next
+        End If
         For Each s As String In New String() {"DELETE FROM D22_HTU_BD WHERE KAISYA_CD = @kai AND HDATA_NO = " & C_HDATA_NO,
                                               "DELETE FROM D21_HTU_HD WHERE KAISYA_CD = @kai AND HDATA_NO = " & C_HDATA_NO,
                                               "DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = 'ZT46S'",
@@ -103,6 +116,46 @@ Public Class DL46Tests
         Dim ds As New DataSet
         FK01.gcnnMain.ExecuteAdapter("SELECT DENHA_GAI_FL FROM D21_HTU_HD WHERE KAISYA_CD = @kai AND HDATA_NO = " & C_HDATA_NO, ds, "T", New SqlParameter("@kai", C_KAI))
         Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("DENHA_GAI_FL")))
+    End Sub
+
+    <Fact>
+    Public Sub DetailSettings_ConsigneeIsSavedAndPrintedWhenTheOrderHasNone()
+        Using f As FRM_DL46_001 = OpenAndSearch()
+            Dim handled As New HashSet(Of Form)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each dlg As FRM_DL46_002 In Application.OpenForms.OfType(Of FRM_DL46_002).ToList()
+                            If Not dlg.Visible OrElse handled.Contains(dlg) Then Continue For
+                            handled.Add(dlg)
+                            Dim box As FRM_DL46_002 = dlg
+                            dlg.BeginInvoke(New Action(
+                                Sub()
+                                    Try
+                                        CType(box.GetType().GetField("txtNm1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box), TextBox).Text = "ZT Consignee"
+                                        CType(box.GetType().GetField("txtOutDir", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box), TextBox).Text = ""
+                                        CType(box.GetType().GetProperty("btnOk", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box), Button).PerformClick()
+                                    Finally
+                                        If box.Visible Then box.Close()       '入れられなかったときも待ち続けない
+                                    End Try
+                                End Sub))
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnSyosai").PerformClick()        'OK のあと検索し直す
+            End Using
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            Assert.Equal(1, sh.RowCount)
+            sh.ClearSelection()
+            sh.AddSelection(0, 0, 1, sh.ColumnCount)
+            Assert.Equal(New String() {"出力しました"}, Run(f, Sub() f.btnF11.PerformClick()).ToArray)
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "PURCHASE ORDER(ZT Trading_発注No" & C_HDATA_NO & ").xlsx")))
+            Assert.Contains("ZT Consignee", pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim))
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL46' AND UNYO_KEY = 'CONSIGNNEE_NM1'", ds, "T", New SqlParameter("@kai", C_KAI))
+        Assert.Equal("ZT Consignee", CStr(ds.Tables("T").Rows(0)("UNYO_VAL")).Trim)
     End Sub
 
     <Fact>
