@@ -1,0 +1,130 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 098 口座登録（M24）：表示（F1）が銀行コードで絞った口座（M24_KOZA）を一覧に出すこと、口座名を変えた行と最終行に入れた
+''' 新しい口座を登録（F5）で M24_KOZA に書くこと、振込依頼人コードだけ入れて銀行の項目の無い行は拒むこと、
+''' 振込料入力（F11 の FRM_M24_002）で入れた上限行の振込料を登録（F5）で M25_FURI_TESURYO に書くこと。
+''' 画面は Main と同じく New FRM_M24_001 で、振込料入力は F11 と同じく New FRM_M24_002（口座コード・口座名）で作って表示し、
+''' セルはエディタを開いて入力する（表示が要る：xvfb-run）。会社 0001 に口座 Z41（銀行 9991）・Z42（銀行 9992）を作り、
+''' Z43 と振込料とともに後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class M24Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+
+    Public Sub New()
+        MyBase.New("M24", C_KAI)
+        For Each k As String() In {New String() {"Z41", "9991"}, New String() {"Z42", "9992"}}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+                "INSERT INTO M24_KOZA (KAISYA_CD, KOZA_CD, KOZA_NM, KOZA_SYU, BANK_CD, BANK_KM, SITEN_CD, SITEN_KM, KOZA_NO, KANAMEIGI, SIYO_KBN, CNTER, INPMAN, TRK_YMD, MNT_YMD)" &
+                " VALUES (@kai, @cd, @nm, 1, @bank, 'ZBANK', '001', 'ZSITEN', '1234567', 'ZKOZA', 1, 0, '9999', GETDATE(), GETDATE())", 0,
+                New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", k(0)), New SqlParameter("@nm", "口座" & k(0)), New SqlParameter("@bank", k(1)))))
+        Next
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        FK01.gcnnMain.RunSql("DELETE FROM M25_FURI_TESURYO WHERE KAISYA_CD = @kai AND KOZA_CD LIKE 'Z4_'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M24_KOZA WHERE KAISYA_CD = @kai AND KOZA_CD IN ('Z41', 'Z42', 'Z43')", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+    End Sub
+
+    ''' <summary>画面の非同期処理（表示・更新）が終わるまでメッセージを回す</summary>
+    Private Shared Sub WaitIdle(ByVal PI_Form As Form)
+        Dim worker = Function(PI_Name As String) TryCast(PI_Form.GetType().GetProperty(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)?.GetValue(PI_Form), ComponentModel.BackgroundWorker)
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+            Application.DoEvents()
+        Loop While (Not PI_Form.Enabled OrElse {"bgWorkerKousin", "bgWorkerHyoji"}.Any(Function(n) worker(n) IsNot Nothing AndAlso worker(n).IsBusy)) AndAlso sw.Elapsed.TotalSeconds < 30
+    End Sub
+
+    ''' <summary>セルのエディタを開いて PI_Value を入れ、セルへ反映する</summary>
+    Private Shared Sub Edit(ByVal f As Form, ByVal PI_Row As Integer, ByVal PI_Col As Integer, ByVal PI_Value As Object)
+        Invoke(f, "ShowEditor", PI_Row, PI_Col)
+        Dim ed As Control = CType(f.GetType().GetField("m_curEditor", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), Control)
+        If TypeOf ed Is Ctl_GcColorNum Then
+            DirectCast(ed, Ctl_GcColorNum).Value = CDec(PI_Value)
+        Else
+            ed.Text = CStr(PI_Value)
+        End If
+        Invoke(f, "CellUpdateFromEditor")
+    End Sub
+
+    Private Shared Function Open() As FRM_M24_001
+        Dim f As New FRM_M24_001()
+        Assert.Empty(WithMessages(f, Sub() f.Show(), Sub(t) WaitIdle(f)))
+        Return f
+    End Function
+
+    Private Shared Function Codes(ByVal sh As SheetView) As String()
+        Return Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, FRM_M24_001.enmCol.Cd).Text).Where(Function(c) c.StartsWith("Z4")).ToArray
+    End Function
+
+    Private Shared Function Rows(ByVal PI_Sql As String) As String()
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter(PI_Sql, ds, "T", New SqlParameter("@kai", C_KAI))
+        Return ds.Tables("T").Rows.Cast(Of DataRow).Select(Function(r) String.Join(":", r.ItemArray.Select(Function(v) If(TypeOf v Is Decimal, CDec(v).ToString("0"), CStr(v).Trim)))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub Search_ListsTheAccountsOfTheBank()
+        Using f As FRM_M24_001 = Open()
+            Ctl(Of Control)(f, "txtSearch_BankCd").Text = "9991"
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(t) WaitIdle(f)))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet
+            Assert.Equal({"Z41"}, Codes(sh))
+            Assert.Equal("口座Z41", sh.Cells(0, FRM_M24_001.enmCol.Nm).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F5_WritesAChangedAndANewAccount()
+        Using f As FRM_M24_001 = Open()
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet
+            Edit(f, Array.IndexOf(Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, FRM_M24_001.enmCol.Cd).Text).ToArray, "Z41"), FRM_M24_001.enmCol.Nm, "変更口座")
+            Dim last As Integer = sh.RowCount - 1
+            Edit(f, last, FRM_M24_001.enmCol.Cd, "Z43")
+            Edit(f, last, FRM_M24_001.enmCol.Nm, "新口座")
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(t) WaitIdle(f)))
+        End Using
+        Assert.Equal({"Z41:変更口座:9991", "Z42:口座Z42:9992", "Z43:新口座:"},
+                     Rows("SELECT KOZA_CD, KOZA_NM, BANK_CD FROM M24_KOZA WHERE KAISYA_CD = @kai AND KOZA_CD LIKE 'Z4_' ORDER BY KOZA_CD"))
+    End Sub
+
+    <Fact>
+    Public Sub F5_PayerCodeWithoutBankDetails_IsRefused()
+        Using f As FRM_M24_001 = Open()
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet
+            Dim last As Integer = sh.RowCount - 1
+            Edit(f, last, FRM_M24_001.enmCol.Cd, "Z43")
+            Edit(f, last, FRM_M24_001.enmCol.Nm, "新口座")
+            Edit(f, last, FRM_M24_001.enmCol.FbIraiCd, "0123456789")
+            Assert.Contains("振込依頼人ｺｰﾄﾞを入力している場合", String.Join("|", WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(t) WaitIdle(f))))
+        End Using
+        Assert.Empty(Rows("SELECT KOZA_CD FROM M24_KOZA WHERE KAISYA_CD = @kai AND KOZA_CD = 'Z43'"))
+    End Sub
+
+    <Fact>
+    Public Sub FeeDialog_F5WritesTheFeesOfTheCeilingRow()
+        Using f As New FRM_M24_002("Z41", "口座Z41")
+            Assert.Empty(WithMessages(f, Sub() f.Show(), Sub(t) WaitIdle(f)))
+            For Each c As Integer In {2, 3, 4, 5}
+                Edit(f, 0, c, c * 110)
+            Next
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(t) WaitIdle(f), DialogResult.Yes)
+            Assert.Contains("既に作成済みの支払伝票の振込手数料は再計算されません。", String.Join("|", msgs))
+        End Using
+        Assert.Equal({"9999999:220:330:440:550"},
+                     Rows("SELECT TO_KIN, TESURYO_1, TESURYO_2, TESURYO_3, TESURYO_4 FROM M25_FURI_TESURYO WHERE KAISYA_CD = @kai AND KOZA_CD = 'Z41'"))
+    End Sub
+End Class
