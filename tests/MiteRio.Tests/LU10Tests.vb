@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' 096 請求締切処理（LU10）：締切日 2026/11/30 で検索（F1）すると月末締の請求先だけを前回締切日とともに一覧に出し、
 ''' 実行（F5）で選んだ請求先の請求締日（M32_TOKSK.SEIQ_SIM_YMD）を進め、締切の一覧（LU10_SEIQ）に載せ、11 月締の売上の回収予定
-''' （R13_KAISYU_YOTEI）を作ること。締切日が無ければ検索しないこと。
+''' （R13_KAISYU_YOTEI）を作ること。締切日が無ければ検索しないこと。請求額参考（FRM_LU10_002）が 9 月末の残高からの締日ごとの前回請求・入金・売上・今回請求を出すこと。
 ''' 画面は Main と同じく New FRM_LU10_001 で作って表示し、条件を入れて検索ボタンの処理と F5 の処理を呼ぶ（表示が要る：xvfb-run）。
 ''' 会社 0001 に事業所 0001・回収方法 0001 の月末締の請求先 ZL10A（10 月まで締切済み、11 月の掛売上 11,000）と 20 日締の ZL10B を作り、後で消す。
 ''' </summary>
@@ -25,6 +25,8 @@ Public Class LU10Tests
         For Each s As String In New String() {"DELETE FROM D12_URI_BD WHERE KAISYA_CD = @kai AND DATA_NO = 990101",
                                               "DELETE FROM D11_URI_HD WHERE KAISYA_CD = @kai AND DATA_NO = 990101",
                                               "DELETE FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZL10%'",
+                                              "DELETE FROM R12_SEIQ WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZL10%'",
+                                              "DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZL10%'",
                                               "DELETE FROM LU10_SEIQ WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZL10%'",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZL10%'",
                                               "DELETE FROM WLU10_SEIQ_SIME_2 WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
@@ -80,6 +82,38 @@ Public Class LU10Tests
         Assert.Equal({"ZL10A:20261199", "ZL10B:20261099"}, Rows("SELECT TOKSK_CD, SEIQ_SIM_YMD FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZL10%' ORDER BY TOKSK_CD"))
         Assert.Equal({"ZL10A"}, Rows("SELECT SEQSK_CD FROM LU10_SEIQ WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZL10%'"))
         Assert.Equal({"ZL10A:11000"}, Rows("SELECT SEQSK_CD, SUM(KAISYU_KIN) FROM R13_KAISYU_YOTEI WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZL10%' AND SIME_YMD = '20261199' GROUP BY SEQSK_CD"))
+    End Sub
+
+    <Fact>
+    Public Sub Sankou_ShowsEachClosingsBillingSinceTheBalance()
+        AddCustomers()
+        '9/30 の請求残 50,000、10 月締に売上 22,000（税 2,000）と入金 30,000、11 月締に売上 11,000（税 1,000）
+        Sql("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_URZN_YMD, ST_URZN_KIN, ST_SEZN_YMD, ST_SEZN_KIN, CNTER) VALUES (@kai, 'ZL10A', '20260930', 50000, '20260930', 50000, 0)")
+        For Each r As String In {"'20261099', '5', 20000, 2000", "'20261099', '6', -30000, 0", "'20261199', '5', 10000, 1000"}
+            Sql("INSERT INTO R12_SEIQ (KAISYA_CD, SEQSK_CD, TOKSK_CD, SEIQ_YMD, DEN_BNR_CD, ZEIOFF, ZEI, KEIJO_FL, CNTER) VALUES (@kai, 'ZL10A', 'ZL10A', " & r & ", 1, 0)")
+        Next
+        Dim grid As New List(Of String)
+        Using f As New FRM_LU10_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, New Date(2026, 11, 30)))
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each dlg As FRM_LU10_002 In Application.OpenForms.OfType(Of FRM_LU10_002).Where(Function(x) x.Visible).ToList()
+                            Dim sh As SheetView = Ctl(Of FpSpread)(dlg, "spd1").ActiveSheet
+                            For r As Integer = 0 To sh.RowCount - 1
+                                grid.Add(String.Join(":", Enumerable.Range(0, 7).Select(Function(c) sh.Cells(r, c).Text.Replace(",", ""))))
+                            Next
+                            dlg.BeginInvoke(New Action(AddressOf dlg.Close))
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnSankou").PerformClick()
+            End Using
+        End Using
+        '締日・前回請求・入金・繰越・売上・内消費税・今回請求（新しい締日が上）
+        Assert.Equal({"2026/11/30:42000:0:42000:11000:1000:53000", "2026/10/31:50000:30000:20000:22000:2000:42000"}, grid.ToArray)
     End Sub
 
     <Fact>
