@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 099 売上参照（D11S）：起動引数のデータNoの売上伝票をヘッダ・明細・合計で出し、メモ ボタンがその伝票のメモを出すこと。
-''' 売上データが消されて削除の履歴（DR11_URI_HD_LOG）だけが残る伝票は、履歴の内容と削除の表示を出すこと。どちらにも無いデータNoは断ること。
+''' 売上データが消されて削除の履歴（DR11_URI_HD_LOG）だけが残る伝票は、履歴の内容と削除の表示を出すこと。どちらにも無いデータNoは断ること。取消（F6）して別の伝票Noを入れると、その伝票の更新履歴を最新の版で出し、|< で最初の版に移ること。
 ''' 画面は Main と同じく起動引数（呼出し元・データNo）を入れて New SalesReferenceForm で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に得意先 ZD11S と売上（データNo 990111、2明細）、削除の履歴（データNo 990112）を入れ、後で消す。
 ''' </summary>
@@ -23,7 +23,7 @@ Public Class D11STests
 
     Protected Overrides Sub Cleanup()
         For Each tbl As String In New String() {"D12_URI_BD", "D11_URI_HD", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG"}
-            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN (990111, 990112)", 0, New SqlParameter("@kai", C_KAI))
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN (990111, 990112, 990113)", 0, New SqlParameter("@kai", C_KAI))
         Next
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZD11S'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
@@ -37,14 +37,17 @@ Public Class D11STests
     End Sub
 
     ''' <summary>得意先 ZD11S と、PI_Hd / PI_Bd（売上または売上履歴）にデータNo PI_No の伝票（伝票毎外税、明細 2 行：10,000 と 5,000、税 1,500。履歴の明細は更新日時でヘッダに結ぶ）</summary>
-    Private Shared Sub AddSlip(ByVal PI_Hd As String, ByVal PI_Bd As String, ByVal PI_No As Integer, ByVal PI_LogCols As String, ByVal PI_LogVals As String)
-        Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIME_TYPE, SIME_YMD1, SIYO_KBN, OYA_FL, TUKA_CD, TRK_YMD, MNT_YMD)" &
-            " VALUES (@kai, 'ZD11S', 'ZD11S', N'参照得意先', N'参照', 0, 99, 1, 1, 'JPY', GETDATE(), GETDATE())")
+    Private Shared Sub AddSlip(ByVal PI_Hd As String, ByVal PI_Bd As String, ByVal PI_No As Integer, ByVal PI_LogCols As String, ByVal PI_LogVals As String,
+                               Optional ByVal PI_Mnt As String = "2026-12-01 10:00:00", Optional ByVal PI_Lines As Integer = 2, Optional ByVal PI_Customer As Boolean = True)
+        If PI_Customer Then
+            Sql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIME_TYPE, SIME_YMD1, SIYO_KBN, OYA_FL, TUKA_CD, TRK_YMD, MNT_YMD)" &
+                " VALUES (@kai, 'ZD11S', 'ZD11S', N'参照得意先', N'参照', 0, 99, 1, 1, 'JPY', GETDATE(), GETDATE())")
+        End If
         Sql("INSERT INTO " & PI_Hd & " (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, HAIT_YMD, SIME_YMD, TOKSK_CD, TOKSK_NM1, TAX_PROC_FL, GENKAKE_FL, KEIJO_FL, TAN_CD, TUKA_CD, RATE, MEMO, CNTER, TRK_YMD, MNT_YMD" & PI_LogCols & ")" &
-            " VALUES (@kai, " & PI_No & ", " & PI_No & ", '20261201', '20261201', '20261299', 'ZD11S', N'参照得意先', 1, 1, 1, '9999', 'JPY', 1, N'検品後に発送', 0, GETDATE(), '2026-12-01 10:00:00'" & PI_LogVals & ")")
-        For Each bd As String In {"1, 'ZH11A', 10, 1000, 10000, 1000", "2, 'ZH11B', 5, 1000, 5000, 500"}
+            " VALUES (@kai, " & PI_No & ", " & PI_No & ", '20261201', '20261201', '20261299', 'ZD11S', N'参照得意先', 1, 1, 1, '9999', 'JPY', 1, N'検品後に発送', 0, GETDATE(), '" & PI_Mnt & "'" & PI_LogVals & ")")
+        For Each bd As String In {"1, 'ZH11A', 10, 1000, 10000, 1000", "2, 'ZH11B', 5, 1000, 5000, 500"}.Take(PI_Lines)
             Sql("INSERT INTO " & PI_Bd & " (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, SUR, TANKA, KIN, ZEI, DENKU_CD, ZEIOFF, CNTER, TRK_YMD, MNT_YMD)" &
-                " VALUES (@kai, " & PI_No & ", " & bd.Substring(0, 1) & ", " & bd & ", '510', " & bd.Split(","c)(4) & ", 0, GETDATE(), '2026-12-01 10:00:00')")
+                " VALUES (@kai, " & PI_No & ", " & bd.Substring(0, 1) & ", " & bd & ", '510', " & bd.Split(","c)(4) & ", 0, GETDATE(), '" & PI_Mnt & "')")
         Next
     End Sub
 
@@ -98,6 +101,30 @@ Public Class D11STests
                 Assert.Equal("ZD11S", Ctl(Of Label)(f, "lblTokskCd").Text)
                 Assert.Equal("16,500", Ctl(Of Label)(f, "lblGokeiKin").Text.Trim)
                 Assert.True(Ctl(Of Label)(f, "lblNotice").Visible)
+            End Sub).Where(Function(m) Not String.IsNullOrEmpty(m)))
+    End Sub
+
+    <Fact>
+    Public Sub F6_AnotherSlipNo_ShowsItsHistory_FirstButtonShowsTheFirstVersion()
+        AddSlip("D11_URI_HD", "D12_URI_BD", 990111, "", "")
+        '990113：12/1 に 1 明細で登録（11,000）、12/2 に 2 明細に修正（16,500）した履歴と、修正後の売上データ
+        AddSlip("DR11_URI_HD_LOG", "DR12_URI_BD_LOG", 990113, ", LOG_FL", ", 1", "2026-12-01 10:00:00", 1, False)
+        AddSlip("DR11_URI_HD_LOG", "DR12_URI_BD_LOG", 990113, ", LOG_FL", ", 3", "2026-12-02 10:00:00", 2, False)
+        AddSlip("D11_URI_HD", "D12_URI_BD", 990113, "", "", "2026-12-02 10:00:00", 2, False)
+        Assert.Empty(Open(990111,
+            Sub(f)
+                Dim den As Control = Ctl(Of Control)(f, "txtDenNo")
+                Assert.Empty(WithMessages(f,
+                    Sub()
+                        Invoke(f, "SubF6Syori")
+                        den.Text = "990113"
+                        den.GetType().GetProperty("Modified").SetValue(den, True)
+                        Invoke(f, "txtDenNo_KeyDown", den, New KeyEventArgs(Keys.Enter))
+                    End Sub, Sub(t) Application.DoEvents()).Where(Function(m) Not String.IsNullOrEmpty(m)))
+                Assert.Equal({"2", "2", "16,500"}, {Ctl(Of Label)(f, "lblRirekiCnt").Text, Ctl(Of Label)(f, "lblRirekiPos").Text, Ctl(Of Label)(f, "lblGokeiKin").Text.Trim})
+                Ctl(Of Button)(f, "btnMoveFirst").PerformClick()
+                Assert.Equal({"1", "11,000"}, {Ctl(Of Label)(f, "lblRirekiPos").Text, Ctl(Of Label)(f, "lblGokeiKin").Text.Trim})
+                Assert.DoesNotContain("ZH11B", GridTexts(f))
             End Sub).Where(Function(m) Not String.IsNullOrEmpty(m)))
     End Sub
 
