@@ -8,7 +8,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 090 ラベル発行（ML61）：得意先のコードの範囲で発行（F10、プレビュー）すると、帳票のひな形 FkHb_ListFmtML61_ラベル発行.xlsx
-''' （setup/ から bin/ へ）に範囲の得意先の名前・住所を流し込むこと。得意先の範囲が逆なら発行しないこと。
+''' （setup/ から bin/ へ）に範囲の得意先の名前・住所を流し込むこと。得意先の範囲が逆なら発行しないこと。閉じるときに用紙と開始位置を ini に書き、次に開いた画面がそれを選んでいること。
 ''' 画面は Main と同じく ini の値と検索条件を用意して New LabelIssueForm で作って表示する（表示が要る：xvfb-run）。
 ''' 画面の Load（InitDisplay）は共通の初期化 FK01_Initialize をもう一度呼び、それは起動引数（会社・担当者・端末）を読む。
 ''' テストの起動引数はテストの実行のものなので、その初期化は断られ（メッセージを閉じる）、ProgramTestBase が入れた値は書き換わる。
@@ -109,6 +109,19 @@ Public Class ML61Tests
         For Each s As String In {"ラベル得意先Ａ", "ラベル得意先Ｂ", "東京都千代田区１－１", "大阪府大阪市北区２－２"}
             Assert.Contains(cells, Function(v) v.Contains(s))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub Closing_RemembersThePaperAndStartPosition()
+        Using f As LabelIssueForm = Open()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboYousi").SelectedIndex = 1
+            Ctl(Of Ctl_GcColorCombo)(f, "cboCol").SelectedIndex = 4
+            Ctl(Of Ctl_GcColorCombo)(f, "cboRow").SelectedIndex = 2
+            f.Close()
+        End Using
+        Using f As LabelIssueForm = Open()
+            Assert.Equal({1, 4, 2}, {"cboYousi", "cboCol", "cboRow"}.Select(Function(n) Ctl(Of Ctl_GcColorCombo)(f, n).SelectedIndex).ToArray)
+        End Using
     End Sub
 
     <Fact>
