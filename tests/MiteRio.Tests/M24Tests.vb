@@ -1,6 +1,8 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Text
 Imports System.Reflection
 Imports FarPoint.Win.Spread
 Imports Xunit
@@ -8,8 +10,9 @@ Imports Xunit
 ''' <summary>
 ''' 098 口座登録（M24）：表示（F1）が銀行コードで絞った口座（M24_KOZA）を一覧に出すこと、口座名を変えた行と最終行に入れた
 ''' 新しい口座を登録（F5）で M24_KOZA に書くこと、振込依頼人コードだけ入れて銀行の項目の無い行は拒むこと、
-''' 振込料入力（F11 の FRM_M24_002）で入れた上限行の振込料を登録（F5）で M25_FURI_TESURYO に書くこと。
-''' 画面は Main と同じく New FRM_M24_001 で、振込料入力は F11 と同じく New FRM_M24_002（口座コード・口座名）で作って表示し、
+''' 振込料入力（F11 の FRM_M24_002）で入れた上限行の振込料を登録（F5）で M25_FURI_TESURYO に書くこと。出力（F10 の FRM_M24_003）の
+''' テキスト出力が、項目選択（MasterOutputForm）で選んだ全項目を、口座コードの範囲の口座ごとにタブ区切りで書くこと。
+''' 画面は Main と同じく New FRM_M24_001 で、振込料入力は F11 と同じく New FRM_M24_002（口座コード・口座名）で、出力設定は F10 と同じく New FRM_M24_003 で作って表示し、
 ''' セルはエディタを開いて入力する（表示が要る：xvfb-run）。会社 0001 に口座 Z41（銀行 9991）・Z42（銀行 9992）を作り、
 ''' Z43 と振込料とともに後で消す。
 ''' </summary>
@@ -126,5 +129,50 @@ Public Class M24Tests
         End Using
         Assert.Equal({"9999999:220:330:440:550"},
                      Rows("SELECT TO_KIN, TESURYO_1, TESURYO_2, TESURYO_3, TESURYO_4 FROM M25_FURI_TESURYO WHERE KAISYA_CD = @kai AND KOZA_CD = 'Z41'"))
+    End Sub
+
+    <Fact>
+    Public Sub TextOutput_WritesTheAccountsInTheRange()
+        Dim file As String = Path.Combine(m_dir, "口座.txt")
+        FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(M24Tests).Assembly.Location)   'テンプレート FkHb_ListFmtMst.xlsm のある bin/
+        Dim msgs As New List(Of String)
+        Using main As FRM_M24_001 = Open()
+            Using f As New FRM_M24_003()
+                f.Show()
+                Application.DoEvents()
+                Ctl(Of Control)(f, "txtCd1").Text = "Z41"
+                Ctl(Of Control)(f, "txtCd2").Text = "Z42"
+                Using t As New Timer With {.Interval = 200}
+                    AddHandler t.Tick,
+                        Sub()
+                            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                If frm Is f OrElse frm Is main OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                                Dim box As Form = frm
+                                If TypeOf frm Is MasterOutputForm Then
+                                    If box.Tag IsNot Nothing Then Continue For
+                                    box.Tag = "done"
+                                    box.BeginInvoke(New Action(
+                                        Sub()
+                                            Ctl(Of Button)(box, "btnAllSelect").PerformClick()
+                                            Ctl(Of Control)(box, "txtFileNm").Text = file
+                                            Ctl(Of Button)(box, "btnOutput").PerformClick()
+                                        End Sub))
+                                Else
+                                    Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                    msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                                    box.BeginInvoke(New Action(AddressOf box.Close))
+                                End If
+                            Next
+                        End Sub
+                    t.Start()
+                    Ctl(Of Button)(f, "btnText").PerformClick()
+                End Using
+            End Using
+        End Using
+        Assert.Equal({"出力しました"}, msgs.ToArray)
+        Dim lines As String() = IO.File.ReadAllLines(file, Encoding.GetEncoding("shift_jis")).Where(Function(l) l.Contains("Z4")).ToArray
+        Assert.Equal(2, lines.Length)
+        Assert.Equal({"Z41", "口座Z41", "9991"}, lines(0).Split(ChrW(9)).Take(3).ToArray)
+        Assert.Equal({"Z42", "口座Z42", "9992"}, lines(1).Split(ChrW(9)).Take(3).ToArray)
     End Sub
 End Class
