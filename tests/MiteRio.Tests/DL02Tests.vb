@@ -10,9 +10,9 @@ Imports Xunit
 ''' <summary>
 ''' 113 出荷指示書（DL02）：得意先で未発行の受注を検索（F1）して一覧に出し、発行（F10、プレビュー）で帳票のひな形
 ''' FkHb_ListFmtDL02_出荷指示書.xlsx（setup/ から bin/ へ）に受注と明細を流し込み、発行フラグ（DEN_FL）を立てること。
-''' 納期の範囲が逆なら検索しないこと。
+''' 納期の範囲が逆なら検索しないこと。詳細設定（ShippingDetailForm）の件名で絞って検索し直し、数量の小数の印字を共有の設定（C15_UNYO）に書くこと。
 ''' 画面は Main と同じく New FRM_DL02_001 で作って表示し、検索ボタン・発行ボタンを押す（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
-''' 会社 0001 に得意先 ZD02 と 2 明細の受注（データNo 990201）を作り、後で消す。
+''' 会社 0001 に得意先 ZD02 と 2 明細の受注（データNo 990201）を作り（詳細設定では件名の違う 990202 も）、後で消す。
 ''' </summary>
 <Collection("FK01")>
 Public Class DL02Tests
@@ -32,8 +32,9 @@ Public Class DL02Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
-        For Each s As String In New String() {"DELETE FROM D07_JYU_BD WHERE KAISYA_CD = @kai AND JDATA_NO = @no",
-                                              "DELETE FROM D06_JYU_HD WHERE KAISYA_CD = @kai AND JDATA_NO = @no",
+        For Each s As String In New String() {"DELETE FROM D07_JYU_BD WHERE KAISYA_CD = @kai AND JDATA_NO IN (@no, 990202)",
+                                              "DELETE FROM D06_JYU_HD WHERE KAISYA_CD = @kai AND JDATA_NO IN (@no, 990202)",
+                                              "DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL02' AND UNYO_KEY LIKE '%_INJI_DEC_ZERO'",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZD02'",
                                               "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
                                               "DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'"}
@@ -117,5 +118,50 @@ Public Class DL02Tests
             Assert.Contains("納期の範囲指定が不正です", Search(f, New Date(2026, 12, 31), New Date(2026, 12, 1)))
             Assert.False(Ctl(Of FpSpread)(f, "spdBody").Visible)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Detail_KenmeiNarrowsTheSearch_AndThePrintStyleIsShared()
+        AddOrder()
+        Sql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, DEN_YMD, NOUKI_YMD, TAN_CD, KENMEI, DEN_FL, TAX_PROC_FL, TUKA_CD, CNTER, INPMAN, CHG_YMD, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, 990202, '   990202', 'ZD02', N'Ｚ出荷先', '20261210', '20261221', '9999', N'別件', 0, 1, 'JPY', 0, '9999', GETDATE(), GETDATE(), GETDATE())")
+        Sql("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, DENKU_CD, KAZEI_CD, TANKA, KIN, CNTER) VALUES (@kai, 990202, 1, 1, 'ZH02A', N'Ｚ出荷品Ａ', 1, '310', 'A2', 100, 100, 0)")
+        Using f As New FRM_DL02_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtTokskCd").Text = "ZD02"
+            Dim msgs As New List(Of String)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
+                            Dim box As Form = frm
+                            box.Tag = "done"
+                            If TypeOf frm Is ShippingDetailForm Then
+                                box.BeginInvoke(New Action(
+                                    Sub()
+                                        Ctl(Of Control)(box, "txtKenmei").Text = "Ｚ出荷"
+                                        Ctl(Of RadioButton)(box, "radSurDecInjiZero").Checked = True
+                                        Ctl(Of Button)(box, "btnOk").PerformClick()
+                                    End Sub))
+                            Else
+                                Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                                box.BeginInvoke(New Action(AddressOf box.Close))
+                            End If
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnSyosai").PerformClick()
+            End Using
+            Assert.Empty(msgs)
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            Assert.Equal(1, sh.RowCount)
+            Assert.Contains("990201", Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(0, c).Text.Trim))
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL02' AND UNYO_KEY = 'SUR_INJI_DEC_ZERO'", ds, "T", New SqlParameter("@kai", C_KAI))
+        Assert.Equal("1", CStr(ds.Tables("T").Rows(0)(0)).Trim)   'radSurDecInjiZero は enmInjiDecimalZero.Zero（1）
     End Sub
 End Class
