@@ -331,7 +331,8 @@ Module FK26
         ' Only customers that are their own billing destination are taken from the master.
         strSQL.AppendLine(" M32.SEQSK_CD = M32.TOKSK_CD AND ")
         strSQL.AppendLine(" M32.SIYO_KBN = " & genmSiyoKbn.SiyoOn & " AND ")
-        strSQL.AppendLine(" M32.GENKAKE_FL = " & genmGenKakeFl.Kake & " AND ")
+        ' 掛 and 前受 customers, as the billing close (LU10) selects them.
+        strSQL.AppendLine(" M32.GENKAKE_FL IN (" & genmGenKakeFl.Kake & ", " & genmGenKakeFl.Mae & ") AND ")
         strSQL.AppendLine(" M32.SIME_TYPE IN (" & genmSimeType.Tuki & ", " & genmSimeType.Syu & ") AND ")
         strSQL.AppendLine(" ((M32.SIME_YMD1 = " & iSimeYmd & ") OR (M32.SIME_YMD2 = " & iSimeYmd & ") OR (M32.SIME_YMD3 = " & iSimeYmd & ")")
 

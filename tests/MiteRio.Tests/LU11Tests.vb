@@ -107,6 +107,22 @@ Public Class LU11Tests
     End Sub
 
     <Fact>
+    Public Sub Search_ListsAdvanceCustomerTheCloseBills()
+        '前受（GENKAKE_FL 3）の月末締の請求先：今回の請求累積は無く、前残 7,000 だけ（請求締切 LU10 はこれも締める）
+        Ins("M32_TOKSK", "TOKSK_CD,SEQSK_CD,TOKSK_NM1,TOKSK_NM2,SIME_TYPE,SIME_YMD1,SIYO_KBN,GENKAKE_FL,SEK_PRN_FL,JIGYOU_CD,SEIQ_SIM_YMD,NYUKIN_GRP_KBN",
+            "ZTA03", "ZTA03", "前受得意先", "", 0, 99, 1, 3, 1, "", "20261199", "")
+        Ins("M63_SEQSK_ZAN", "SEQSK_CD,ST_SEZN_YMD,ST_SEZN_KIN,CNTER", "ZTA03", "20260331", 7000D, 0)
+        Using f As New FRM_LU11_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "2026/11/30"))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            Dim r As Integer = Enumerable.Range(0, sh.RowCount).Single(Function(i) sh.Cells(i, 0).Text = "ZTA03")
+            Assert.Equal(7000D, CDec(sh.Cells(r, 9).Value))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_DateWithoutBills_ShowsNoDataMessage()
         Using f As New FRM_LU11_001()
             f.Show()
