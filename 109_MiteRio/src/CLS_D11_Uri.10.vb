@@ -380,8 +380,8 @@ Partial Public Class CLS_D11_Uri
             udtSb.AppendLine(" '" & CInt(PI_LogKbn) & "', ")
             udtSb.AppendLine(" UH.TOTAL_KIN, ")
             udtSb.AppendLine(" UH.LINE_CNT, ")
-            ' The program ID written to the log is fixed and does not depend on the caller.
-            udtSb.AppendLine(" 'D33', ")                                                                    '.NET対応
+            ' The program ID written to the log is the running program's.
+            udtSb.AppendLine(" '" & Com06.Com06_ForSql(FK01.gstrPgID, False) & "', ")                                                                    '.NET対応
             udtSb.AppendLine(" '" & Com06.Com06_ForSql(FK01.gstrTanmatuName, False) & "', ")
             udtSb.AppendLine(" UH.TRK_YMD, ")
             udtSb.AppendLine(" '" & Com06.Com06_ForSql(PI_MntYmd, False) & "', ")

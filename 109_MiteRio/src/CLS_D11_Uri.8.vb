@@ -463,9 +463,9 @@ Partial Public Class CLS_D11_Uri
             ' the VALUES list.
             sbSql.AppendLine(" " & iTotalZeroHu & ", ")
             sbSql.AppendLine(" " & siLINE_CNT & ", ")
-            ' MNT_PG_ID is always the fixed literal 'D33'. MNT_PC_NM takes the terminal name from
+            ' MNT_PG_ID is the running program's ID. MNT_PC_NM takes the terminal name from
             ' FK01.
-            sbSql.AppendLine(" 'D33', ")
+            sbSql.AppendLine(" '" & Replace(FK01.gstrPgID, "'", "''") & "', ")
             sbSql.AppendLine(" N'" & Replace(FK01.gstrTanmatuName, "'", "''") & "', ")
             sbSql.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             sbSql.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")

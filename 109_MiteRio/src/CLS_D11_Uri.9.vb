@@ -145,7 +145,7 @@ Partial Public Class CLS_D11_Uri
             sbSelect.AppendLine(" TOTAL_KIN = " & CStr(decTotal_kin) & ", ") 'ヘッダー合計金額
             sbSelect.AppendLine(" LINE_CNT = " & CStr(lngLINE_CNT) & ", ")   '明細行数
             '2011/05/30 追加 ----------------------------------------------------------------- END
-            sbSelect.AppendLine(" MNT_PG_ID = '" & "D33" & "', ") '更新ﾌﾟﾛｸﾞﾗﾑID
+            sbSelect.AppendLine(" MNT_PG_ID = '" & Com06_ForSql(FK01.gstrPgID, False) & "', ") '更新ﾌﾟﾛｸﾞﾗﾑID
             sbSelect.AppendLine(" MNT_PC_NM = N'" & Com06_ForSql(FK01.gstrTanmatuName, False) & "', ") '更新PC名
             ' MNT_YMD and CHG_YMD both receive PI_MntYmd, so the two columns always match
             ' after this update.

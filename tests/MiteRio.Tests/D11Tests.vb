@@ -80,13 +80,14 @@ Public Class D11Tests
         AddMasters()
         Dim msgs As List(Of String) = SaveNewSale()
         Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.TAN_CD, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.TAN_CD, H.MNT_PG_ID, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
                                      " FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
                                      " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd", ds, "D11",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
         Dim rows As DataRowCollection = ds.Tables("D11").Rows
         Assert.Equal(1, rows.Count)
         Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
+        Assert.Equal("D11", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal("510", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
         Assert.Equal(5D, CDec(rows(0)("SUR")))
