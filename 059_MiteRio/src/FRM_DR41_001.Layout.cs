@@ -560,6 +560,15 @@ namespace MiteRio
             EnabledChanged += FRM_DR41_001_EnabledChanged;
             KeyDown += FRM_DR41_001_KeyDown;
             FormClosing += FRM_DR41_001_FormClosing;
+            // この画面が使うのは 取消（F6）と 終了（F12）だけ：他のキーは 024 DR21・042 DR06 の画面と同じく隠す
+            foreach (Button btn in new Button[] { btnF5, btnF7, btnF8, btnF9, btnF10, btnF11 })
+            {
+                btn.Enabled = false;
+                btn.Text = "";
+                btn.Visible = false;
+            }
+            foreach (Label lbl in new Label[] { lblF5, lblF7, lblF8, lblF9, lblF10, lblF11 })
+                lbl.Visible = false;
             lblFrmTitle.Text = "入出庫更新履歴照会";
             AutoScaleMode = AutoScaleMode.Font;
             ClientSize = new Size(1171, 593);

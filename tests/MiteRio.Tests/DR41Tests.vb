@@ -87,6 +87,8 @@ Public Class DR41Tests
             Application.DoEvents()
             '今の伝票は最後の履歴と同じなので、履歴 2 件の最後（修正後）を表示
             Assert.Equal("2", Ctl(Of Label)(f, "lblRirekiCnt").Text)
+            'この画面のキーは 取消（F6）と 終了（F12）だけ
+            Assert.Equal({"btnF6", "btnF12"}, {f.btnF5, f.btnF6, f.btnF7, f.btnF8, f.btnF9, f.btnF10, f.btnF11, f.btnF12}.Where(Function(b) b.Visible).Select(Function(b) b.Name).ToArray())
             Assert.Equal("2", Ctl(Of Label)(f, "lblRirekiPos").Text)
             Assert.Equal("修正後", Ctl(Of Label)(f, "lblLogFl").Text)
             Assert.Equal("入庫処理", Ctl(Of Label)(f, "lblSyoriKbn").Text)
