@@ -636,8 +636,8 @@ Partial Public Class CLS_D31_Sir
             ' Any number of allocation rows gives 1, and none gives 0. The flag is recomputed from
             ' D34_HAIFU each time rather than toggled, so calling this repeatedly is harmless.
             sb.AppendLine(" HAIFU_SUMI_FL = (CASE WHEN A.HAIFU_COUNT = 0 THEN 0 ELSE 1 END), ")
-            ' The program id is fixed as 'D33' whatever the caller is.
-            sb.AppendLine(" MNT_PG_ID = 'D33', ")
+            ' The program id is the running program's.
+            sb.AppendLine(" MNT_PG_ID = '" & Replace(gstrPgID, "'", "''") & "', ")
             sb.AppendLine(" MNT_PC_NM = '" & Replace(gstrTanmatuName, "'", "''") & "', ")
             sb.AppendLine(" MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
             ' MNT_YMD and CHG_YMD both receive the same PI_MntYmd value.

@@ -469,7 +469,7 @@ F_ENDS:
             Next
             strSql.AppendLine(" " & w_LineCnt & ", ")
             strSql.AppendLine(" " & w_TotKin & ", ")
-            strSql.AppendLine(" 'D33', ")
+            strSql.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
             strSql.AppendLine(" N'" & gstrTanmatuName & "', ")
             strSql.AppendLine(" '" & PI_MntYmd & "', ")
             strSql.AppendLine(" '" & PI_MntYmd & "', ")

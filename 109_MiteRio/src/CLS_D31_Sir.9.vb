@@ -122,8 +122,8 @@ Partial Public Class CLS_D31_Sir
             Next
             w_Sql.AppendLine(" TOTAL_KIN = " & w_KosyouZeiStrage & ", ")
             w_Sql.AppendLine(" LINE_CNT = " & w_ItiRec & ", ")
-            ' MNT_PG_ID is always 'D33', whichever screen calls this.
-            w_Sql.AppendLine(" MNT_PG_ID = 'D33', ")
+            ' MNT_PG_ID is the running program's ID.
+            w_Sql.AppendLine(" MNT_PG_ID = '" & Com06_ForSql(gstrPgID, False) & "', ")
             ' The terminal name comes from the global gstrTanmatuName, not from PI_HdStruct.
             w_Sql.AppendLine(" MNT_PC_NM = N'" & Com06_ForSql(gstrTanmatuName, False) & "', ")
             w_Sql.AppendLine(" MNT_YMD = '" & Com06_ForSql(PI_MntYmd, False) & "', ")

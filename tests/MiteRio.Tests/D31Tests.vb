@@ -86,7 +86,7 @@ Public Class D31Tests
         AddMasters()
         Dim msgs As List(Of String) = SaveNewPurchase()
         Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.TAN_CD, H.TOTAL_KIN, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.KAZEI_CD FROM D31_SIR_HD H" &
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.TAN_CD, H.TOTAL_KIN, H.MNT_PG_ID, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.KAZEI_CD FROM D31_SIR_HD H" &
                                      " INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
                                      " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd", ds, "D31",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
@@ -94,6 +94,7 @@ Public Class D31Tests
         Assert.Equal(1, rows.Count)
         Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
         Assert.Equal(5000D, CDec(rows(0)("TOTAL_KIN")))
+        Assert.Equal("D31", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal("110", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
         Assert.Equal(10D, CDec(rows(0)("SUR")))
