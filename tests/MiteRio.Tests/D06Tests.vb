@@ -81,7 +81,7 @@ Public Class D06Tests
         AddMasters()
         Dim msgs As List(Of String) = SaveNewOrder()
         Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT H.JYU_NO, H.TAN_CD, H.TOTAL_KIN, H.LINE_CNT, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.JYU_NO, H.TAN_CD, H.TOTAL_KIN, H.LINE_CNT, H.MNT_PG_ID, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
                                      " FROM D06_JYU_HD H INNER JOIN D07_JYU_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.JDATA_NO = H.JDATA_NO" &
                                      " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd", ds, "D06",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
@@ -90,6 +90,7 @@ Public Class D06Tests
         Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
         Assert.Equal(5000D, CDec(rows(0)("TOTAL_KIN")))
         Assert.Equal(1, CInt(rows(0)("LINE_CNT")))
+        Assert.Equal("D06", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal("410", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
         Assert.Equal(5D, CDec(rows(0)("SUR")))
