@@ -99,7 +99,7 @@ Public Class D01Tests
         AddMasters()
         Dim msgs As List(Of String) = SaveNewQuotation()
         Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT H.MIT_NO, H.TAN_CD, H.TOTAL_KIN, H.LINE_CNT, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.MIT_NO, H.TAN_CD, H.TOTAL_KIN, H.LINE_CNT, H.MNT_PG_ID, B.DENKU_CD, B.HIN_CD, B.SUR, B.TANKA, B.KIN, B.GEN_ZEIOFF" &
                                      " FROM D01_MIT_HD H INNER JOIN D02_MIT_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.MDATA_NO = H.MDATA_NO" &
                                      " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd", ds, "D01",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
@@ -107,6 +107,7 @@ Public Class D01Tests
         Assert.Equal(1, rows.Count)
         Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
         Assert.Equal(5000D, CDec(rows(0)("TOTAL_KIN")))
+        Assert.Equal("D01", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal(1, CInt(rows(0)("LINE_CNT")))
         Assert.Equal("C10", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(C_HIN, rows(0)("HIN_CD").ToString.Trim)
