@@ -73,7 +73,7 @@ Public Class D71Tests
         End Using
 
         Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.SEQSK_CD, H.TAN_CD, H.TOTAL_KIN, B.DENKU_CD, B.KIN FROM D71_NYUKN_HD H" &
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.SEQSK_CD, H.TAN_CD, H.TOTAL_KIN, H.MNT_PG_ID, B.DENKU_CD, B.KIN FROM D71_NYUKN_HD H" &
                                      " INNER JOIN D72_NYUKN_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
                                      " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd", ds, "D71",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
@@ -82,6 +82,7 @@ Public Class D71Tests
         Assert.Equal(C_TOK, rows(0)("SEQSK_CD").ToString.Trim)
         Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
         Assert.Equal(12345D, CDec(rows(0)("TOTAL_KIN")))
+        Assert.Equal("D71", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal("610", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(12345D, CDec(rows(0)("KIN")))
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
