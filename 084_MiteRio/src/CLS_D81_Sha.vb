@@ -1848,8 +1848,8 @@ Public Class CLS_D81_Sha
             Next i
             wkSb.AppendLine(" " & TotalKin_NoSousai & ", ")
             wkSb.AppendLine(" " & LineCnt & ", ")
-            'プログラムIDはD36で固定
-            wkSb.AppendLine(" 'D36', ")
+            'プログラムIDは実行中のプログラムのID
+            wkSb.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
             wkSb.AppendLine(" N'" & gstrTanmatuName & "', ")
             wkSb.AppendLine(" '" & PI_MntYmd & "', ")
             wkSb.AppendLine(" '" & PI_MntYmd & "', ")
@@ -1958,8 +1958,8 @@ Public Class CLS_D81_Sha
             wkSb.AppendLine(" TOTAL_KIN = " & TotalKin_NoSousai & ", ")
             wkSb.AppendLine(" LINE_CNT = " & LineCnt & ", ")
 
-            'プログラムIDはD36で固定
-            wkSb.AppendLine(" MNT_PG_ID = 'D36', ")
+            'プログラムIDは実行中のプログラムのID
+            wkSb.AppendLine(" MNT_PG_ID = '" & Replace(gstrPgID, "'", "''") & "', ")
             wkSb.AppendLine(" MNT_PC_NM = N'" & gstrTanmatuName & "', ")
             wkSb.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
             wkSb.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")
@@ -2427,8 +2427,8 @@ Public Class CLS_D81_Sha
             wkSb.AppendLine(" '" & CInt(PI_LogKbn) & "', ")
             wkSb.AppendLine(" SH.TOTAL_KIN, ")
             wkSb.AppendLine(" SH.LINE_CNT, ")
-            'プログラムIDはD36で固定
-            wkSb.AppendLine(" 'D36', ")
+            'プログラムIDは実行中のプログラムのID
+            wkSb.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
             wkSb.AppendLine(" '" & gstrTanmatuName & "', ")
             wkSb.AppendLine(" SH.TRK_YMD, ")
             wkSb.AppendLine(" '" & PI_MntYmd & "', ")

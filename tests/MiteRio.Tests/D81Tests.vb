@@ -69,7 +69,7 @@ Public Class D81Tests
         End Using
 
         Dim ds As New DataSet
-        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.SIHSK_CD, H.TAN_CD, B.DENKU_CD, B.KIN FROM D81_SHA_HD H" &
+        FK01.gcnnMain.ExecuteAdapter("SELECT H.DEN_NO, H.SIHSK_CD, H.TAN_CD, H.MNT_PG_ID, B.DENKU_CD, B.KIN FROM D81_SHA_HD H" &
                                      " INNER JOIN D82_SHA_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
                                      " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd", ds, "D81",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
@@ -77,6 +77,7 @@ Public Class D81Tests
         Assert.Equal(1, rows.Count)
         Assert.Equal(C_SIR, rows(0)("SIHSK_CD").ToString.Trim)
         Assert.Equal("9999", rows(0)("TAN_CD").ToString.Trim)
+        Assert.Equal("D81", rows(0)("MNT_PG_ID").ToString.Trim)
         Assert.Equal("310", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(23456D, CDec(rows(0)("KIN")))
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
