@@ -8,7 +8,7 @@ Imports Xunit
 ''' 102 データ削除処理（C30）：3 年より前の決算年月日を選んで実行（F5）し、パスワードを入れて続行すると、その日までの伝票を消し、
 ''' 後の伝票は残すこと（見積で見る）。3 年より前の年度が無ければ決算年月日が無いと断ること。
 ''' 画面は Main と同じく New DataDeletionForm で作って表示する（表示が要る：xvfb-run）。パスワードは確認画面に入れて開始ボタンを押す。
-''' 他のデータを消さないよう、削除は会社 Z030（会社・在庫開始日 2023/01/01・会社 0001 と同じ伝区・2021 年度と 2026 年度の販売年度・残高のある請求先と支払先・見積 2 件を作る）で行い、その会社の行を後で消す。
+''' 他のデータを消さないよう、削除は会社 Z030（会社・在庫開始日 2021/01/01（在庫の繰越も通る）・会社 0001 と同じ伝区・2021 年度と 2026 年度の販売年度・残高のある請求先と支払先・見積 2 件を作る）で行い、その会社の行を後で消す。
 ''' 断る方は会社 0001（3 年より前の年度が無い）で見る。
 ''' </summary>
 <Collection("FK01")>
@@ -82,7 +82,7 @@ Public Class C30Tests
                 " VALUES (@kai, '" & (y + 1) & "0399', '" & y & "0401', '" & (y + 1) & "0331', " & (y - 2020) & ", 0, '9999', GETDATE(), GETDATE())")
         Next
         '在庫開始日は削除する日の後（在庫の繰り越しはしない）
-        Sql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, UNYO_VAL, HENKO_OK, HYOJI_OK, CNTER) VALUES (@kai, '', '', 'ZAIKO_KAISI_YMD', 'ZAIKO_KAISI_YMD', '20230101', '1', '1', 0)")
+        Sql("INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, KEY_NM, UNYO_VAL, HENKO_OK, HYOJI_OK, CNTER) VALUES (@kai, '', '', 'ZAIKO_KAISI_YMD', 'ZAIKO_KAISI_YMD', '20210101', '1', '1', 0)")
         '伝区は会社 0001 と同じ（伝票のクラスが初期化で読む）
         Sql("INSERT INTO C06_DENKU (KAISYA_CD, DENKU_CD, GENKAKE_FL, DENKU_RM, KAIK_FUGO, ZEIDEN_FL, ZAIK_FUGO, SUR_FUGO, URIK_FUGO, MUKE_FUGO, SIWAKE_FL, MHAR_FUGO, KNG_FUGO, TANKA_FUGO, TANKA_UPD_FL, DEN_BNR_CD, SIYO_KBN, UTIWAKE_FL, BNR_FUGO, DENKU_NM, GYOMU_FL, CNTER) SELECT @kai, DENKU_CD, GENKAKE_FL, DENKU_RM, KAIK_FUGO, ZEIDEN_FL, ZAIK_FUGO, SUR_FUGO, URIK_FUGO, MUKE_FUGO, SIWAKE_FL, MHAR_FUGO, KNG_FUGO, TANKA_FUGO, TANKA_UPD_FL, DEN_BNR_CD, SIYO_KBN, UTIWAKE_FL, BNR_FUGO, DENKU_NM, GYOMU_FL, CNTER FROM C06_DENKU WHERE KAISYA_CD = '0001'")
         '残高を繰り越す請求先・支払先（残高の行が無いと繰り越しが進まない）
