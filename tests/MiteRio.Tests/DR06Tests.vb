@@ -1,0 +1,84 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+Imports FarPoint.Win.Spread
+Imports Xunit
+
+''' <summary>
+''' 042 受注参照（DR06）：呼出し元と同じくデータNo を起動引数にして開くと、その受注（ヘッダと明細）をすぐ出し、
+''' 履歴表示では変更前のログと今の受注を版として出して前の版へ移れること。無いデータNo なら断ること。
+''' 画面は Main と同じく起動引数を入れて New FRM_DR06_001 で作って表示する（表示が要る：xvfb-run）。受注の検索画面は開かない。
+''' 会社 0001 に受注（データNo・受注No 990642）とその変更前のログを作り、後で消す。
+''' </summary>
+<Collection("FK01")>
+Public Class DR06Tests
+    Inherits ProgramTestBase
+
+    Private Const C_KAI As String = "0001"
+    Private ReadOnly m_param As String() = FK01.gstrAddParam
+
+    Public Sub New()
+        MyBase.New("DR06", C_KAI)
+    End Sub
+
+    Protected Overrides Sub Cleanup()
+        For Each tbl As String In New String() {"D06_JYU_HD", "D07_JYU_BD", "DR06_JYU_HD_LOG", "DR07_JYU_BD_LOG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND JDATA_NO = 990642", 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
+        If m_param IsNot Nothing Then FK01.gstrAddParam = m_param
+    End Sub
+
+    ''' <summary>データNo PI_DataNo を起動引数にして画面を表示し、PI_Check で見る。出たメッセージを返す</summary>
+    Private Shared Function Open(ByVal PI_DataNo As Integer, ByVal PI_Check As Action(Of FRM_DR06_001)) As List(Of String)
+        FK01.gstrAddParam = New String() {"", "", CStr(PI_DataNo)}
+        Using f As New FRM_DR06_001()
+            Dim msgs As List(Of String) = WithMessages(f, Sub() f.Show(), Sub(texts) Application.DoEvents())
+            PI_Check(f)
+            Return msgs.Where(Function(m) Not String.IsNullOrEmpty(m)).ToList()
+        End Using
+    End Function
+
+    Private Shared Function Cells(ByVal PI_Form As Form) As List(Of String)
+        Dim sh As SheetView = Ctl(Of FpSpread)(PI_Form, "spd1").ActiveSheet
+        Return (From r In Enumerable.Range(0, sh.RowCount) From c In Enumerable.Range(0, sh.ColumnCount) Select sh.Cells(r, c).Text.Trim).ToList()
+    End Function
+
+    <Fact>
+    Public Sub QuickDisplay_ShowsTheOrderAndHistoryStepsToTheEarlierVersion()
+        Const C_HD As String = "(KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, DEN_YMD, KENMEI, TUKA_CD, TAN_CD, CNTER, INPMAN, TRK_YMD, MNT_YMD"
+        Const C_BD As String = "(KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, CNTER"
+        For Each sql As String In New String() {
+                "INSERT INTO D06_JYU_HD " & C_HD & ") VALUES (@kai, 990642, '990642', 'ZT42', '20261210', 'Ｚ件名新', 'JPY', '9999', 1, '9999', '2026-12-10 09:00:00', '2026-12-11 09:00:00')",
+                "INSERT INTO D07_JYU_BD " & C_BD & ") VALUES (@kai, 990642, 1, 1, 'ZT42H', 'Ｚ受注品', 12, 500, 6000, 1)",
+                "INSERT INTO DR06_JYU_HD_LOG " & C_HD & ", LOG_FL) VALUES (@kai, 990642, '990642', 'ZT42', '20261210', 'Ｚ件名旧', 'JPY', '9999', 0, '9999', '2026-12-10 09:00:00', '2026-12-10 09:00:00', 1)",
+                "INSERT INTO DR07_JYU_BD_LOG " & C_BD & ", MNT_YMD) VALUES (@kai, 990642, 1, 1, 'ZT42H', 'Ｚ受注品', 8, 500, 4000, 0, '2026-12-10 09:00:00')"}
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI)))
+        Next
+        Dim msgs As List(Of String) = Open(990642,
+            Sub(f)
+                Assert.Equal("990642", Ctl(Of Control)(f, "txtJyuNo").Text.Trim)
+                Assert.Equal("ZT42", Ctl(Of Label)(f, "lblTokskCd").Text.Trim)
+                Assert.Equal("Ｚ件名新", Ctl(Of Label)(f, "lblKenmei").Text.Trim)
+                Assert.Contains("Ｚ受注品", Cells(f))
+                Assert.Contains("6,000", Cells(f))
+                '履歴表示（受注No の確定と同じ処理）：今の受注が最新の版、前の版は変更前のログ
+                Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubModeRirekiDsp"), Sub(texts) Application.DoEvents()))
+                Assert.Equal("2", Ctl(Of Label)(f, "lblRirekiCnt").Text.Trim)
+                Invoke(f, "btnMove_Click", Ctl(Of Button)(f, "btnMovePrevious"), EventArgs.Empty)
+                Assert.Equal("Ｚ件名旧", Ctl(Of Label)(f, "lblKenmei").Text.Trim)
+                Assert.Contains("4,000", Cells(f))
+                Assert.DoesNotContain("6,000", Cells(f))
+            End Sub)
+        Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub QuickDisplay_RefusesADataNoWithoutOrder()
+        Dim msgs As List(Of String) = Open(990642, Sub(f) Exit Sub)
+        Assert.Contains(msgs, Function(m) m.StartsWith("指定された受注伝票は存在しません。"))
+    End Sub
+
+End Class
