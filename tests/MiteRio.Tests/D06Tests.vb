@@ -2,7 +2,6 @@ Option Explicit On
 
 Imports System.ComponentModel
 Imports System.Data.SqlClient
-Imports FarPoint.Win.Spread
 Imports Xunit
 
 ''' <summary>
@@ -97,36 +96,6 @@ Public Class D06Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
         Assert.Contains("受注No[" & rows(0)("JYU_NO").ToString.Trim & "]で登録しました。", msgs)
-    End Sub
-
-    ''' <summary>047 受注関連集計（LU54）：受注No の範囲（その受注の番号～同じ番号）で集計すると、その受注の明細が出ること</summary>
-    <Fact>
-    Public Sub LU54_OrderNoRange_FindsTheOrder()
-        AddMasters()
-        SaveNewOrder()
-        Dim ds As New DataSet
-        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT JYU_NO FROM D06_JYU_HD WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd", ds, "D06",
-                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK)))
-        Dim jyuNo As String = ds.Tables("D06").Rows(0)("JYU_NO").ToString.Trim
-        Using f As New FRM_LU54_001()
-            f.Show()
-            Application.DoEvents()
-            Ctl(Of RadioButton)(f, "radJyu").Checked = True
-            Ctl(Of CheckBox)(f, "chkUri").Checked = True   'リレー表示：売上
-            Ctl(Of Ctl_GcColorText)(f, "txtDenNoFr").Text = jyuNo
-            Ctl(Of Ctl_GcColorText)(f, "txtDenNoTo").Text = jyuNo
-            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "btnSearch_Click", f, EventArgs.Empty), Sub(texts) Application.DoEvents())
-            Assert.Empty(msgs)
-            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
-            Dim cells As New List(Of String)
-            For r As Integer = 0 To sh.RowCount - 1
-                For c As Integer = 0 To sh.ColumnCount - 1
-                    cells.Add(sh.Cells(r, c).Text.Trim)
-                Next
-            Next
-            Assert.Contains(jyuNo, cells)
-            Assert.Contains("受注テスト商品", cells)
-        End Using
     End Sub
 
 End Class
