@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' 067 支払締切処理（LS10）：月締めの支払締切日で検索（F1）すると、その日が締日の支払先を締め対象の伝票数とともに出し、
 ''' 実行（F5）で選んだ支払先を締めて支払先マスタの支払締日（SHA_SIM_YMD）を進め、支払締切の記録（LS10_SIHA）と支払予定（R23_KESAI_YOTEI）を作ること。
-''' 仮支払締切日が支払締切日より後なら断ること。
+''' 支払額参考（FRM_LS10_002）は支払先の締日ごとの仕入（R22_SIHA）を出すこと。仮支払締切日が支払締切日より後なら断ること。
 ''' 画面は New FRM_LS10_001 で作って表示し、検索ボタン・F5 の処理を呼ぶ（表示が要る：xvfb-run）。
 ''' 会社 0001 に月末締めの仕入先（＝支払先）ZT10 と 2026/11 締めの掛仕入（データNo 990010）を作り（支払方法は db/ の基本データの 0001 現金）、後で消す。
 ''' </summary>
@@ -26,6 +26,7 @@ Public Class LS10Tests
         For Each s As String In New String() {"DELETE FROM D32_SIR_BD WHERE KAISYA_CD = @kai AND DATA_NO = 990010",
                                               "DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIHSK_CD = 'ZT10'",
                                               "DELETE FROM R23_KESAI_YOTEI WHERE KAISYA_CD = @kai AND SIHSK_CD = 'ZT10'",
+                                              "DELETE FROM R22_SIHA WHERE KAISYA_CD = @kai AND SIHSK_CD = 'ZT10'",
                                               "DELETE FROM LS10_SIHA WHERE KAISYA_CD = @kai AND SIHSK_CD = 'ZT10'",
                                               "DELETE FROM WLS10_SIHA_SIME_2 WHERE KAISYA_CD = @kai AND SIHSK_CD = 'ZT10'",
                                               "DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = 'ZT10'",
@@ -81,6 +82,40 @@ Public Class LS10Tests
         Assert.Equal("20261199", r23("SIME_YMD").ToString.Trim)
         Assert.Equal("20261199", r23("KAISYU_YMD").ToString.Trim)
         Assert.True(CDec(r23("KAISYU_KIN")) >= 5000D)
+    End Sub
+
+    <Fact>
+    Public Sub Reference_ShowsThePurchasesOfTheClosingPeriod()
+        AddSupplier()
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO R22_SIHA (KAISYA_CD, SIHSK_CD, SIRSK_CD, SIH_SIMYMD, DEN_BNR_CD, KEIJO_FL, DATA_NO, ZEIOFF, ZEI, CNTER) VALUES (@kai, 'ZT10', 'ZT10', '20261199', '1', 1, 990010, 5000, 500, 0)",
+            0, New SqlParameter("@kai", C_KAI)))
+        Dim rows As New List(Of String)
+        Using f As New FRM_LS10_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, ""))
+            '支払額参考の画面（モーダル）の一覧を読んで閉じる
+            Using t As New Timer With {.Interval = 100}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As FRM_LS10_002 In Application.OpenForms.OfType(Of FRM_LS10_002).ToList()
+                            If Not frm.Visible OrElse frm.Tag IsNot Nothing Then Continue For
+                            frm.Tag = "done"
+                            Dim sh As SheetView = Ctl(Of FpSpread)(frm, "spd1").ActiveSheet
+                            For r As Integer = 0 To sh.RowCount - 1
+                                rows.Add(String.Join("|", Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(r, c).Text.Trim)))
+                            Next
+                            frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        Next
+                    End Sub
+                t.Start()
+                Invoke(f, "btnSankou_Click", f, EventArgs.Empty)
+            End Using
+        End Using
+        '締日 2026/11/30：前回残 0、支払 0、仕入 5,500（税抜 5,000 + 税 500）
+        Dim row As String = Assert.Single(rows)
+        Assert.StartsWith("2026/11/30|0|0|0|5,500|", row)
     End Sub
 
     <Fact>
