@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 042 受注参照（DR06）：呼出し元と同じくデータNo を起動引数にして開くと、その受注（ヘッダと明細）をすぐ出し、
-''' 履歴表示では変更前のログと今の受注を版として出して前の版へ移れること。無いデータNo なら断ること。
+''' 履歴表示では変更前のログと今の受注を版として出して前の版へ移れること。メモ・Ship Via・船名のボタンはその受注の文を出すこと。無いデータNo なら断ること。
 ''' 画面は Main と同じく起動引数を入れて New FRM_DR06_001 で作って表示する（表示が要る：xvfb-run）。受注の検索画面は開かない。
 ''' 会社 0001 に受注（データNo・受注No 990642）とその変更前のログを作り、後で消す。
 ''' </summary>
@@ -73,6 +73,39 @@ Public Class DR06Tests
                 Assert.DoesNotContain("6,000", Cells(f))
             End Sub)
         Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub MemoShipViaVesselButtons_ShowTheOrdersTexts()
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, DEN_YMD, TUKA_CD, MEMO, SHIP_VIA, VESSEL_NAME, CNTER, MNT_YMD) VALUES (@kai, 990642, '990642', 'ZT42', '20261210', 'JPY', 'Ｚメモ', 'Ｚ便', 'Ｚ丸', 1, '2026-12-11 09:00:00')",
+            0, New SqlParameter("@kai", C_KAI)))
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, SUR, CNTER) VALUES (@kai, 990642, 1, 1, 'ZT42H', 1, 1)", 0, New SqlParameter("@kai", C_KAI)))
+        Dim shown As New Dictionary(Of String, String)
+        Dim msgs As List(Of String) = Open(990642,
+            Sub(f)
+                Assert.Equal("メモ 有", Ctl(Of Button)(f, "btnMemo").Text)
+                Using t As New Timer With {.Interval = 100}
+                    AddHandler t.Tick,
+                        Sub()
+                            For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                If frm Is f OrElse Not frm.Visible OrElse frm.Tag IsNot Nothing Then Continue For
+                                frm.Tag = "done"
+                                shown(frm.GetType().Name) = Ctl(Of Label)(frm, "lblMemo").Text
+                                frm.BeginInvoke(New Action(AddressOf frm.Close))
+                            Next
+                        End Sub
+                    t.Start()
+                    For Each btn As String In New String() {"btnMemo_Click", "btnShipVia_Click", "btnVessel_Click"}
+                        Invoke(f, btn, f, EventArgs.Empty)
+                    Next
+                End Using
+            End Sub)
+        Assert.Empty(msgs)
+        Assert.Equal("Ｚメモ", shown("FRM_DR06_002"))
+        Assert.Equal("Ｚ便", shown("FRM_DR06_003"))
+        Assert.Equal("Ｚ丸", shown("FRM_DR06_004"))
     End Sub
 
     <Fact>
