@@ -11,7 +11,7 @@ Imports Xunit
 ''' FkHb_ListFmtDL42_海外文書(受注).xlsx（setup/ から bin/ へ）から ORDER CONFIRMATION(得意先_受注No).xlsx に書き出して、
 ''' 受注の発行フラグ（DEN_GAI_FL）を立てること。詳細設定の条件（商品）で検索し、詳細設定の出力先フォルダに書くこと。何も選ばずにエクセルを押すと断ること。
 ''' 画面は New FRM_DL42_001 で作って表示し、検索ボタン・F11 の処理を呼ぶ（表示が要る：xvfb-run）。出力先は ini の前回フォルダが無いので一時フォルダ。
-''' 会社 0001 に海外の得意先 ZT42C（ORDER CONFIRMATION を出す）と受注（データNo・受注No 990420）を作り、後で消す。
+''' 会社 0001 に海外の得意先 ZT42C（ORDER CONFIRMATION を出す）と受注（データNo・受注No 990420）を作り、後で消す（詳細設定の OK が書く共有設定 C15_UNYO の DL42 の行も。db/ の基本データには無い）。
 ''' </summary>
 <Collection("FK01")>
 Public Class DL42Tests
@@ -29,6 +29,7 @@ Public Class DL42Tests
         For Each s As String In New String() {"DELETE FROM D07_JYU_BD WHERE KAISYA_CD = @kai AND JDATA_NO = 990420",
                                               "DELETE FROM D06_JYU_HD WHERE KAISYA_CD = @kai AND JDATA_NO = 990420",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZT42C'",
+                                              "DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL42'",
                                               "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
                                               "DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'"}
             FK01.gcnnMain.RunSql(s, 0, New SqlParameter("@kai", C_KAI))

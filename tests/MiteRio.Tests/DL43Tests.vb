@@ -11,7 +11,7 @@ Imports Xunit
 ''' FkHb_ListFmtDL43_海外文書(売上).xlsx（setup/ から bin/ へ）から PACKING LIST(得意先_伝票No).xlsx と INVOICE(…).xlsx に書き出して、
 ''' 売上の PACKLIST_FL・INVOICE_FL を立てること。詳細設定の条件（商品）で検索し、詳細設定の出力先フォルダに書くこと。売上No の範囲が逆なら断ること。
 ''' 画面は New FRM_DL43_001 で作って表示し、検索ボタン・F11 の処理を呼ぶ（表示が要る：xvfb-run）。出力先は ini の前回フォルダが無いので一時フォルダ。
-''' 会社 0001 に海外の得意先 ZT43C と売上（データNo・伝票No 990430）を作り、後で消す。
+''' 会社 0001 に海外の得意先 ZT43C と売上（データNo・伝票No 990430）を作り、後で消す（詳細設定の OK が書く共有設定 C15_UNYO の DL43 の行も。db/ の基本データには無い）。
 ''' </summary>
 <Collection("FK01")>
 Public Class DL43Tests
@@ -29,6 +29,7 @@ Public Class DL43Tests
         For Each s As String In New String() {"DELETE FROM D12_URI_BD WHERE KAISYA_CD = @kai AND DATA_NO = 990430",
                                               "DELETE FROM D11_URI_HD WHERE KAISYA_CD = @kai AND DATA_NO = 990430",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZT43C'",
+                                              "DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL43'",
                                               "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
                                               "DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'"}
             FK01.gcnnMain.RunSql(s, 0, New SqlParameter("@kai", C_KAI))
