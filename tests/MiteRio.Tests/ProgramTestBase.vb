@@ -19,6 +19,15 @@ Public MustInherit Class ProgramTestBase
     Protected ReadOnly m_dir As String
     Private ReadOnly m_saved As Object()
 
+    ''' <summary>書いたファイルを開く xdg-open（Com08.COM08_OpenFile）はテストでは何も開かない：PATH の先頭に何もしない xdg-open を置く</summary>
+    Shared Sub New()
+        Dim bin As String = Path.Combine(Path.GetTempPath(), "MiteRioTests_bin")
+        Directory.CreateDirectory(bin)
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "exit 0" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", bin & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
+
     ''' <param name="PI_PgId">FK01.gstrPgID（ini は一時フォルダの FkHb_&lt;PI_PgId&gt;.ini）</param>
     ''' <param name="PI_KaiCd">FK01.gstrKaiCd</param>
     ''' <param name="PI_Tanmatu">FK01.gstrTanmatu</param>
