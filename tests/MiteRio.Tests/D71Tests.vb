@@ -28,6 +28,9 @@ Public Class D71Tests
         FK01.gcnnMain.RunSql("DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = @kai AND DATA_NO IN (SELECT DATA_NO FROM D71_NYUKN_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT71%')", 0, kai)
         FK01.gcnnMain.RunSql("DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT71%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT71%'", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"R11_URINYUKN", "R14_URINYUKNMAE"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT71%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
         For Each tbl As String In New String() {"D16_URI_KESI", "D12_URI_BD", "D11_URI_HD"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO = 997101", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -85,6 +88,13 @@ Public Class D71Tests
         Assert.Equal("610", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(12345D, CDec(rows(0)("KIN")))
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
+        '入金は売掛（R11）を入金額だけ下げ、前受（R14）には入らない（伝区 610 の売掛符号 -1・前受符号 0）
+        Dim rui As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT (SELECT SUM(ZEIOFF + ZEI) FROM R11_URINYUKN WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd AND DEN_BNR_CD = '6') AS R11," &
+                                     " (SELECT COUNT(*) FROM R14_URINYUKNMAE WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd) AS R14", rui, "RUI",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Assert.Equal(-12345D, CDec(rui.Tables("RUI").Rows(0)("R11")))
+        Assert.Equal(0, CInt(rui.Tables("RUI").Rows(0)("R14")))
     End Sub
 
     ''' <summary>

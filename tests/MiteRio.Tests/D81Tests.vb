@@ -30,6 +30,9 @@ Public Class D81Tests
         Next
         FK01.gcnnMain.RunSql("DELETE FROM D81_SHA_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT81%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT81%'", 0, New SqlParameter("@kai", C_KAI))
+        For Each tbl As String In New String() {"R21_SIRSHA", "R24_SIRSHAMAE"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT81%'", 0, New SqlParameter("@kai", C_KAI))
+        Next
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -80,6 +83,13 @@ Public Class D81Tests
         Assert.Equal("310", rows(0)("DENKU_CD").ToString.Trim)
         Assert.Equal(23456D, CDec(rows(0)("KIN")))
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
+        '支払は買掛（R21）を支払額だけ下げ、前払（R24）には入らない（伝区 310 の買掛符号 -1・前払符号 0）
+        Dim rui As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT (SELECT SUM(ZEIOFF + ZEI) FROM R21_SIRSHA WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT81%' AND DEN_BNR_CD = '3') AS R21," &
+                                     " (SELECT COUNT(*) FROM R24_SIRSHAMAE WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT81%') AS R24", rui, "RUI",
+                                     New SqlParameter("@kai", C_KAI))
+        Assert.Equal(-23456D, CDec(rui.Tables("RUI").Rows(0)("R21")))
+        Assert.Equal(0, CInt(rui.Tables("RUI").Rows(0)("R24")))
     End Sub
 
     ''' <summary>
