@@ -2014,7 +2014,7 @@ Public Class FRM_M65_001
             'ファイルを保存
             xlsFile.Save()
             ' Opens the saved file with the program associated with its extension.
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             WK_Ds.Dispose()
             WK_Ds = Nothing

@@ -917,7 +917,7 @@ Function_Error:
             ' Each file is opened with its associated program, one process per file.
             If chkPreview.Checked Then
                 For ii As Integer = 0 To m_fileArr.Count - 1
-                    System.Diagnostics.Process.Start(m_fileArr(ii))
+                    COM08_OpenFile(m_fileArr(ii))
                 Next
             Else
                 '帳票出力処理を終了しました

@@ -388,7 +388,7 @@ Partial Public Class PurchaseHistoryForm
             ' program associated with it, and a failure such as a missing file is reported in a
             ' message box.
             If Me.lblFilePath.Text.Trim <> "" Then
-                System.Diagnostics.Process.Start(Me.lblFilePath.Text.Trim)
+                COM08_OpenFile(Me.lblFilePath.Text.Trim)
             End If
         Catch ex As Exception
             Dim stTrace As StackTrace = New StackTrace()

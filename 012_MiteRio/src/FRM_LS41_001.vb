@@ -1932,7 +1932,7 @@ Public Class FRM_LS41_001
             pck.SaveAs(fiXls)
 
             'エクセルファイル表示
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             MakeExcelDirect_Juni = 0
 
@@ -2185,7 +2185,7 @@ Public Class FRM_LS41_001
             pck.SaveAs(fiXls)
 
             'エクセルファイル表示
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             MakeExcelDirect_Suii = 0
 

@@ -992,7 +992,7 @@ Public Class FRM_LS02_001
             MDL_LS02_Main.m_frmSyori = Nothing
 
             '開く
-            System.Diagnostics.Process.Start(strXlsNm)
+            COM08_OpenFile(strXlsNm)
 
         Catch ex As Exception
             Dim st As New System.Diagnostics.StackTrace()

@@ -263,7 +263,7 @@ Partial Public Class FRM_DR21_001
             ' with its associated application.
             If lblFilePath.Text.Trim() <> "" Then
 
-                Process.Start(lblFilePath.Text.Trim())
+                COM08_OpenFile(lblFilePath.Text.Trim())
 
             End If
 

@@ -515,7 +515,7 @@ Public Class FRM_M67_002
             XlWS.Cells.AutoFitColumns() ' 自動幅
             XlXP.Save()
             ' Opens the saved workbook with the program associated with the file type.
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
             ' OpenXML 用　ここまで *************************************************
             SelDs.Dispose()
             SelDs = Nothing

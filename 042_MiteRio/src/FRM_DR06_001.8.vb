@@ -665,7 +665,7 @@ Partial Public Class FRM_DR06_001
                 ' The path is opened with the program registered for it. A missing file or one
                 ' with no registered program throws, and the error is shown in the message box
                 ' below.
-                Process.Start(lblFilePath.Text.Trim)
+                COM08_OpenFile(lblFilePath.Text.Trim)
             End If
 
         Catch ex As Exception

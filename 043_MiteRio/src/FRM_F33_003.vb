@@ -433,7 +433,7 @@ Public Class FRM_F33_003
             ew.Cells.AutoFitColumns()
             EP.Save()
             ' The file opens in the application associated with its extension.
-            System.Diagnostics.Process.Start(xlFilePath)
+            COM08_OpenFile(xlFilePath)
 
             'ここまで来れたら正常終了
             fn_Out = 0

@@ -404,7 +404,7 @@ Partial Public Class PaymentHistoryForm
             If lblFilePath.Text.Trim <> "" Then
                 ' A missing file, or one with no associated program, throws. The error is shown in
                 ' a message box instead of ending the form.
-                System.Diagnostics.Process.Start(lblFilePath.Text.Trim)
+                COM08_OpenFile(lblFilePath.Text.Trim)
             End If
             Exit Sub
         Catch ex As Exception

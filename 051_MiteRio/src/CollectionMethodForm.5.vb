@@ -428,7 +428,7 @@ Partial Public Class CollectionMethodForm
             MS_ExcelPackage.Save()
 
             'ブックを開く
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
 
             'DataSet解放
@@ -438,7 +438,7 @@ Partial Public Class CollectionMethodForm
 
             '戻り値設定
             MakeExcel_Direct = 0
-            ' If Process.Start throws, the file has already been saved, but the function still
+            ' If COM08_OpenFile throws, the file has already been saved, but the function still
             ' returns -255 with that exception's message.
             Exit Try
 

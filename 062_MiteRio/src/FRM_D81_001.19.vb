@@ -157,12 +157,12 @@ Partial Public Class FRM_D81_001
 					Com05_IniSet(gstrMyPgIniFullPath, Name, "DownloadDirNm", strDownLoadDirNm)
 				Else
 					If CStr(lblFilePath.Tag).Trim() <> "" Then
-						Process.Start(CStr(lblFilePath.Tag).Trim())
+						COM08_OpenFile(CStr(lblFilePath.Tag).Trim())
 					End If
 				End If
 			Else
 				If CStr(lblFilePath.Tag).Trim() <> "" Then
-					Process.Start(CStr(lblFilePath.Tag).Trim())
+					COM08_OpenFile(CStr(lblFilePath.Tag).Trim())
 				End If
 			End If
 		Catch ex As Exception

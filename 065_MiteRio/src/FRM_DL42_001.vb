@@ -754,10 +754,10 @@ Public Class FRM_DL42_001
             End If
 
             If chkPreview.Checked Then
-                ' Process.Start opens each file with the program associated with .xlsx.
+                ' COM08_OpenFile opens each file with the program associated with .xlsx.
                 For fIdx As Integer = 0 To m_fileArr.Count - 1
                     'ファイルは最終的に処理されるので破棄処理いらない
-                    System.Diagnostics.Process.Start(m_fileArr(fIdx))
+                    COM08_OpenFile(m_fileArr(fIdx))
                 Next
             Else
                 MessageBox.Show("出力しました", "海外文書(受注)", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -765,7 +765,7 @@ Public Class FRM_DL43_001
             ' Opens every written file with the program associated with .xlsx.
             If chkPreview.Checked Then
                 For ii As Integer = 0 To m_fileArr.Count - 1
-                    Process.Start(m_fileArr(ii))
+                    COM08_OpenFile(m_fileArr(ii))
                 Next
             Else
                 MessageBox.Show("出力しました", "海外文書(売上)", MessageBoxButtons.OK, MessageBoxIcon.Information)

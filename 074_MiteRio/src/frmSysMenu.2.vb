@@ -875,7 +875,7 @@ Partial Public Class frmSysMenu
                 cLink.LinkVisited = True
                 ' The address is opened through the shell, so it goes to whatever handler is
                 ' registered for it.
-                System.Diagnostics.Process.Start(sTagAdress)
+                COM08_OpenFile(sTagAdress)
             End If
 
         Catch ex As Exception

@@ -613,7 +613,7 @@ Partial Public Class frmSysMenu
             gstrFAQ_Url = GetFAQ_Url(gstrFAQ_VerNo, gstrFAQ_UserId)
 
             ' The URL is handed to the shell, so it opens in the user's default handler for it.
-            Process.Start(gstrFAQ_Url)
+            COM08_OpenFile(gstrFAQ_Url)
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim Stack As StackFrame = st.GetFrame(0)

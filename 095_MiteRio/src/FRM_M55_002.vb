@@ -692,7 +692,7 @@ Public Class FRM_M55_002
             package.Save()
 
             '確認用にExcelを起動する
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             ds.Dispose()
             ds = Nothing

@@ -455,7 +455,7 @@ Partial Public Class StaffMasterForm
 
     Private Sub btnOpenImgDir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOpenImgDir.Click
         ' The image folder path is opened with its shell association.
-        System.Diagnostics.Process.Start(gstrImgDirNm)
+        COM08_OpenFile(gstrImgDirNm)
     End Sub
 
     Private Sub CreateKoumokuList(ByVal PI_Taisyo As SheetKind, ByRef PO_KoumokuList As List(Of MstDef.gtypMstListKoumoku))
@@ -762,7 +762,7 @@ Partial Public Class StaffMasterForm
             cEpH.Save()
 
             'Excelを開く
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             '片付け'=============================================
             dsData.Dispose()

@@ -117,7 +117,7 @@ Public Class FRM_M24_003
     End Sub
 
     Private Sub btnDesignXls_Click(sender As Object, e As EventArgs)
-        Process.Start(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        COM08_OpenFile(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
     End Sub
 
 
@@ -623,7 +623,7 @@ Public Class FRM_M24_003
             ep.Save()
             ' Excel output is confirmed by opening the saved file with its associated program, so
             ' no message box follows.
-            Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             wDsData.Dispose()
             wDsData = Nothing

@@ -222,7 +222,7 @@ Partial Public Class OperationSettingsForm
         Try
             ' The label text is handed to the shell, so the text must be something the shell can
             ' open.
-            System.Diagnostics.Process.Start(lblFAQ_Url.Text)
+            COM08_OpenFile(lblFAQ_Url.Text)
 
         Catch ex As Exception
             Dim st As New StackTrace()

@@ -551,7 +551,7 @@ Partial Public Class FRM_D06_001
                         Else
                             wkDirFull = FK01.gstrMyTmpDirNm
                         End If
-                        ' This branch downloads the file but does not call Process.Start.
+                        ' This branch downloads the file but does not call COM08_OpenFile.
                         If MDL_FK30_WebReport.DownloadWRChobo("in", "", m_PgTableInfo.PG_ID, dstWK, wkDirFull, strMsg) <> 0 Then
                             Return
                         End If
@@ -562,17 +562,17 @@ Partial Public Class FRM_D06_001
                         If CStr(lblFilePath.Tag).Trim() <> "" Then
                             ' Opens the file with the program Windows associates with it. A blank
                             ' path does nothing.
-                            System.Diagnostics.Process.Start(CStr(lblFilePath.Tag).Trim())
+                            COM08_OpenFile(CStr(lblFilePath.Tag).Trim())
                         End If
                     End If
                 Else
                     If CStr(lblFilePath.Tag).Trim() <> "" Then
-                        System.Diagnostics.Process.Start(CStr(lblFilePath.Tag).Trim())
+                        COM08_OpenFile(CStr(lblFilePath.Tag).Trim())
                     End If
                 End If
             Else
                 If CStr(lblFilePath.Tag).Trim() <> "" Then
-                    System.Diagnostics.Process.Start(CStr(lblFilePath.Tag).Trim())
+                    COM08_OpenFile(CStr(lblFilePath.Tag).Trim())
                 End If
             End If
             Exit Sub

@@ -620,14 +620,14 @@ Partial Public Class FRM_D21_001
 
                 Else
                     If CStr(Me.lblFilePath.Tag).Trim <> "" Then
-                        ' Process.Start on a path opens it in the program associated with the file
+                        ' COM08_OpenFile on a path opens it in the program associated with the file
                         ' type.
-                        System.Diagnostics.Process.Start(CStr(Me.lblFilePath.Tag).Trim)
+                        COM08_OpenFile(CStr(Me.lblFilePath.Tag).Trim)
                     End If
                 End If
             Else
                 If CStr(Me.lblFilePath.Tag).Trim <> "" Then
-                    System.Diagnostics.Process.Start(CStr(Me.lblFilePath.Tag).Trim)
+                    COM08_OpenFile(CStr(Me.lblFilePath.Tag).Trim)
                 End If
             End If
         Catch ex As Exception

@@ -205,17 +205,17 @@ Partial Public Class FRM_D31_001
                         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "DownloadDirNm", wrDownloadPath)
                     Else
                         If CStr(lblFilePath.Tag).Trim <> "" Then
-                            System.Diagnostics.Process.Start(CStr(lblFilePath.Tag).Trim)
+                            COM08_OpenFile(CStr(lblFilePath.Tag).Trim)
                         End If
                     End If
                 Else
                     If CStr(lblFilePath.Tag).Trim <> "" Then
-                        System.Diagnostics.Process.Start(CStr(lblFilePath.Tag).Trim)
+                        COM08_OpenFile(CStr(lblFilePath.Tag).Trim)
                     End If
                 End If
             Else
                 If CStr(lblFilePath.Tag).Trim <> "" Then
-                    System.Diagnostics.Process.Start(CStr(lblFilePath.Tag).Trim)
+                    COM08_OpenFile(CStr(lblFilePath.Tag).Trim)
                 End If
             End If
 

@@ -57,7 +57,7 @@ Partial Public Class ProductionInputForm
 
             ' Only the body is escaped; the subject and the empty to, cc and bcc values go into
             ' the mailto string as they are.
-            Process.Start(String.Format("mailto:{0}?subject={1}&body={2}&cc={3}&bcc={4}", _
+            COM08_OpenFile(String.Format("mailto:{0}?subject={1}&body={2}&cc={3}&bcc={4}", _
                 "", "生産指示書", strBody, "", ""))
 
         Catch exWin32 As System.ComponentModel.Win32Exception

@@ -928,7 +928,7 @@ Public Class FRM_DL46_001
             If chkPreview.Checked Then
                 ' Each workbook opens with the program Windows associates with .xlsx.
                 For i As Integer = 0 To m_fileArr.Count - 1 Step 1
-                    System.Diagnostics.Process.Start(m_fileArr(i))
+                    COM08_OpenFile(m_fileArr(i))
                 Next
             Else
                 MessageBox.Show("出力しました", "海外文書(発注)", MessageBoxButtons.OK, MessageBoxIcon.Information)

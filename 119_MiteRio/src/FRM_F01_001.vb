@@ -1774,7 +1774,7 @@ Public Class FRM_F01_001
 
             objHB.Save()
             ' Opens the saved workbook with the program registered for .xlsx.
-            Process.Start(pathName)
+            COM08_OpenFile(pathName)
 
         Finally
             If strErrMsg <> "" Then

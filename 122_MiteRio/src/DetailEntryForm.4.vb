@@ -245,7 +245,7 @@ Partial Public Class DetailEntryForm
             ' The text box only gates the action; the path opened comes from gstrXlsDirNm and
             ' m_ExcelTemplateNm. A missing file is reported through the catch below.
             If Trim(txtDesignSheetNm.Text) <> "" Then
-                Process.Start(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+                COM08_OpenFile(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
             End If
         Catch ex As Exception
             Dim stTrace As New StackTrace()

@@ -123,7 +123,7 @@ Partial Public Class PurchaseDetailForm
             xlWork.Save()
 
             '作成したエクセルファイルを開く
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             Export_ExcelDirect = 0
 

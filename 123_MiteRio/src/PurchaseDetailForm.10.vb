@@ -301,7 +301,7 @@ Partial Public Class PurchaseDetailForm
             xlsexcel.Save()
 
             ' Opens the saved file with whatever program Windows associates with it.
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
 
             Export_ExcelDirect = 0

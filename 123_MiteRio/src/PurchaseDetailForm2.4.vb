@@ -926,7 +926,7 @@ Partial Public Class PurchaseDetailForm2
             ' the system has associated with the file, and a missing file surfaces as the caught
             ' exception.
             If Trim(txtDesignSheetNm.Text) <> "" Then
-                Call System.Diagnostics.Process.Start(FK01.gstrXlsDirNm & "\" & MDL_LS03_Main.m_ExcelTemplateNm)
+                Call COM08_OpenFile(FK01.gstrXlsDirNm & "\" & MDL_LS03_Main.m_ExcelTemplateNm)
             End If
         Catch ex As Exception
             Dim st As New StackTrace()

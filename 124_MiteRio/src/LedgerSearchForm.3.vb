@@ -403,7 +403,7 @@ Partial Public Class LedgerSearchForm
             ' The text only gates the action; the file opened is m_ExcelTemplateNm in
             ' gstrXlsDirNm, via its associated application.
             If Trim(txtDesignSheetNm.Text) <> "" Then
-                Process.Start(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+                COM08_OpenFile(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
             End If
 
         Catch ex As Exception

@@ -494,7 +494,7 @@ Partial Public Class PaymentDetailForm
                 ' プログレスバーキャンセルチェック
                 If m_frmSyori.CancelClicked Then
                     PO_ErrMsg = "処理を中止しました。"
-                    ' Leaving the Try skips Save and Process.Start, so nothing is written or
+                    ' Leaving the Try skips Save and COM08_OpenFile, so nothing is written or
                     ' opened and nRtn stays -255.
                     Exit Try
                 End If
@@ -503,7 +503,7 @@ Partial Public Class PaymentDetailForm
             s.Cells.AutoFitColumns()
             ep.Save()
             ' Opens the saved file with the program Windows associates with it.
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             nRtn = 0
 

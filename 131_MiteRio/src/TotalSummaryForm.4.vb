@@ -280,7 +280,7 @@ Partial Public Class TotalSummaryForm
             XlsPkg.SaveAs(New FileInfo(PI_FileNm))
 
             ' This opens the saved file in whatever application is associated with .xlsx.
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             wRtn = 0
 
@@ -662,7 +662,7 @@ Partial Public Class TotalSummaryForm
 
             XlsPkg.SaveAs(New FileInfo(PI_FileNm))
 
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
             wRtn = 0
 
         Catch ex As Exception

@@ -34,7 +34,7 @@ Partial Public Class CompletedGoodsLotForm
 
                 ' The path is built from the directory and template name, not from the sheet-name
                 ' text, which only has to be non-blank.
-                System.Diagnostics.Process.Start(gstrXlsDirNm & "\" & MDL_LZ62_Main.m_ExcelTemplateNm)
+                COM08_OpenFile(gstrXlsDirNm & "\" & MDL_LZ62_Main.m_ExcelTemplateNm)
 
             End If
 

@@ -634,7 +634,7 @@ Partial Public Class ProductionDetailForm
             pck.Save()
 
             ' The file is opened only after the save completes.
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
             Export_ExcelDirect = 0
 
         Catch ex As Exception

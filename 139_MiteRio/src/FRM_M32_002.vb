@@ -538,7 +538,7 @@ Public Class FRM_M32_002
     Private Sub btnDesignXls_Click(sender As Object, e As EventArgs) Handles btnDesignXls.Click
         ' This opens the same template path that ReportPrint checks, using the file's associated
         ' application.
-        Process.Start(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        COM08_OpenFile(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
     End Sub
 
     '出荷時に戻す

@@ -378,7 +378,7 @@ Public Class PrintOutputSettingsForm
     End Sub
 
     Private Sub btnDesignXls_Click(sender As System.Object, e As System.EventArgs) Handles btnDesignXls.Click
-        System.Diagnostics.Process.Start(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        COM08_OpenFile(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
     End Sub
 
     Private Sub btnSyukkaVal_Click(sender As System.Object, e As System.EventArgs) Handles btnSyukkaVal.Click
@@ -953,7 +953,7 @@ Public Class PrintOutputSettingsForm
             Pck.Save()
 
             ' The saved workbook opens in whatever application is associated with its extension.
-            System.Diagnostics.Process.Start(PI_FileNm)
+            COM08_OpenFile(PI_FileNm)
 
             drwCurM34.Dispose()
             drwCurM34 = Nothing

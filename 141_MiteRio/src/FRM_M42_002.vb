@@ -462,7 +462,7 @@ Public Class FRM_M42_002
 
 #Region "デザインタブ"
     Private Sub btnDesignXls_Click(sender As Object, e As EventArgs) Handles btnDesignXls.Click
-        System.Diagnostics.Process.Start(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        COM08_OpenFile(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
     End Sub
 
     ''' <summary>

@@ -451,7 +451,7 @@ Public Class ProductPrintSettingsForm
     ''' in Load when Excel is not registered.
     ''' </summary>
     Private Sub btnDesignXls_Click(sender As Object, e As EventArgs) Handles btnDesignXls.Click
-        System.Diagnostics.Process.Start(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
+        COM08_OpenFile(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
     End Sub
 
     ''' <summary>
