@@ -119,7 +119,7 @@ Public Class LU42Tests
     <Fact>
     Public Sub F10_WritesTheCustomerTotalsIntoTheBook()
         Using f As TotalSummaryForm = Open()
-            '保存のあとブックを開く Process.Start(ファイル) は Mono では失敗してメッセージが出る（ブックは書き終えている）ので、文言は問わない
+            '保存のあと開くブックは xdg-open に渡る
             Run(f, Sub() f.btnF10.PerformClick())
         End Using
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "ZT合計.xlsx")))
