@@ -9,6 +9,7 @@ Imports Xunit
 ''' 097 担当者登録（M29）：開くと担当者（M29_TANTO）を一覧に出し、名称を変えた行と最終行に入れた新しい担当者を登録（F5）で
 ''' M29_TANTO に書くこと。登録済みのコードを新しい行に入れると拒むこと。対象変更（F8）で部課を選ぶと部課（M28_BUKA）の一覧に替わること。
 ''' 画面は Main と同じく New StaffMasterForm で作って表示し、セルはエディタを開いて入力する（表示が要る：xvfb-run）。
+''' エクセル（F10）は保存先に一覧の担当者を見出し付きで書くこと（保存先のダイアログは示された名前のまま「保存」で答える）。
 ''' 会社 0001 に部課 Z29 と担当者 Z291 を作り、Z292 とともに後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -122,6 +123,41 @@ Public Class M29Tests
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet
             Dim r As Integer = RowOf(sh, StaffMasterForm.enmColBk.Cd, "Z29")
             Assert.Equal({"0001", "Ｚ部課"}, {sh.Cells(r, StaffMasterForm.enmColBk.JigyouCd).Text, sh.Cells(r, StaffMasterForm.enmColBk.Nm).Text})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F10_WritesTheStaffIntoTheBook()
+        FK01.gstrMyTmpDirNm = m_dir
+        FK01.gstrXlsDirNm = IO.Path.GetDirectoryName(GetType(M29Tests).Assembly.Location)
+        Using f As StaffMasterForm = Open()
+            Dim msgs As New List(Of String)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each dlg As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x IsNot f).ToList()
+                            Dim box As Form = dlg
+                            Dim save As Button = box.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                            If save Is Nothing Then
+                                Dim fi As FieldInfo = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                msgs.Add(If(fi Is Nothing, box.Text, CStr(fi.GetValue(box))))
+                                box.BeginInvoke(New Action(AddressOf box.Close))
+                            Else
+                                box.BeginInvoke(New Action(Sub() save.PerformClick()))
+                            End If
+                        Next
+                    End Sub
+                t.Start()
+                Invoke(f, "SubF10Syori")
+            End Using
+            '開くのはファイルを渡された外のプログラム（Process.Start が断られるとそのメッセージが出る）
+            Assert.True(msgs.All(Function(m) m.Contains("Access denied")), String.Join("|", msgs))
+        End Using
+        Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(IO.Path.Combine(m_dir, "担当者リスト.xlsx")))
+            Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Dim hdr As String() = Enumerable.Range(1, ws.Dimension.End.Column).Select(Function(c) ws.Cells(1, c).Text).ToArray
+            Dim r As Integer = Enumerable.Range(2, ws.Dimension.End.Row - 1).Single(Function(x) ws.Cells(x, Array.IndexOf(hdr, "担当者コード") + 1).Text = "Z291")
+            Assert.Equal({"担当一", "Ｚ部"}, {ws.Cells(r, Array.IndexOf(hdr, "担当者名") + 1).Text, ws.Cells(r, Array.IndexOf(hdr, "部課") + 1).Text})
         End Using
     End Sub
 End Class
