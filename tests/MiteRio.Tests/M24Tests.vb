@@ -11,7 +11,7 @@ Imports Xunit
 ''' 098 口座登録（M24）：表示（F1）が銀行コードで絞った口座（M24_KOZA）を一覧に出すこと、口座名を変えた行と最終行に入れた
 ''' 新しい口座を登録（F5）で M24_KOZA に書くこと、振込依頼人コードだけ入れて銀行の項目の無い行は拒むこと、
 ''' 振込料入力（F11 の FRM_M24_002）で入れた上限行の振込料を登録（F5）で M25_FURI_TESURYO に書くこと。出力（F10 の FRM_M24_003）の
-''' テキスト出力が、項目選択（MasterOutputForm）で選んだ全項目を、口座コードの範囲の口座ごとにタブ区切りで書くこと。
+''' テキスト出力が、項目選択（MasterOutputForm）で選んだ全項目を、口座コードの範囲の口座ごとにタブ区切りで書くこと、エクセル出力が同じ口座を見出しの下に 1 行ずつ書くこと。
 ''' 画面は Main と同じく New FRM_M24_001 で、振込料入力は F11 と同じく New FRM_M24_002（口座コード・口座名）で、出力設定は F10 と同じく New FRM_M24_003 で作って表示し、
 ''' セルはエディタを開いて入力する（表示が要る：xvfb-run）。会社 0001 に口座 Z41（銀行 9991）・Z42（銀行 9992）を作り、
 ''' Z43 と振込料とともに後で消す。
@@ -131,9 +131,8 @@ Public Class M24Tests
                      Rows("SELECT TO_KIN, TESURYO_1, TESURYO_2, TESURYO_3, TESURYO_4 FROM M25_FURI_TESURYO WHERE KAISYA_CD = @kai AND KOZA_CD = 'Z41'"))
     End Sub
 
-    <Fact>
-    Public Sub TextOutput_WritesTheAccountsInTheRange()
-        Dim file As String = Path.Combine(m_dir, "口座.txt")
+    ''' <summary>出力設定（FRM_M24_003）に口座コード Z41～Z42 を入れて PI_Button を押し、項目選択で全項目・出力先 PI_File を選んで出力する。出たメッセージの文言を返す</summary>
+    Private Shared Function Output(ByVal PI_Button As String, ByVal PI_File As String) As List(Of String)
         FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(M24Tests).Assembly.Location)   'テンプレート FkHb_ListFmtMst.xlsm のある bin/
         Dim msgs As New List(Of String)
         Using main As FRM_M24_001 = Open()
@@ -154,7 +153,7 @@ Public Class M24Tests
                                     box.BeginInvoke(New Action(
                                         Sub()
                                             Ctl(Of Button)(box, "btnAllSelect").PerformClick()
-                                            Ctl(Of Control)(box, "txtFileNm").Text = file
+                                            Ctl(Of Control)(box, "txtFileNm").Text = PI_File
                                             Ctl(Of Button)(box, "btnOutput").PerformClick()
                                         End Sub))
                                 Else
@@ -165,14 +164,34 @@ Public Class M24Tests
                             Next
                         End Sub
                     t.Start()
-                    Ctl(Of Button)(f, "btnText").PerformClick()
+                    Ctl(Of Button)(f, PI_Button).PerformClick()
                 End Using
             End Using
         End Using
-        Assert.Equal({"出力しました"}, msgs.ToArray)
+        Return msgs
+    End Function
+
+    <Fact>
+    Public Sub TextOutput_WritesTheAccountsInTheRange()
+        Dim file As String = Path.Combine(m_dir, "口座.txt")
+        Assert.Equal({"出力しました"}, Output("btnText", file).ToArray)
         Dim lines As String() = IO.File.ReadAllLines(file, Encoding.GetEncoding("shift_jis")).Where(Function(l) l.Contains("Z4")).ToArray
         Assert.Equal(2, lines.Length)
         Assert.Equal({"Z41", "口座Z41", "9991"}, lines(0).Split(ChrW(9)).Take(3).ToArray)
         Assert.Equal({"Z42", "口座Z42", "9992"}, lines(1).Split(ChrW(9)).Take(3).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub ExcelOutput_WritesTheAccountsInTheRange()
+        Dim file As String = Path.Combine(m_dir, "口座.xlsx")
+        '開くのはファイルを渡された外のプログラム（Process.Start が断られるとそのメッセージが出る）
+        Dim msgs As List(Of String) = Output("btnExcel", file)
+        Assert.True(msgs.All(Function(m) m.Contains("Access denied")), String.Join("|", msgs))
+        Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(file))
+            Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Dim rows As String() = Enumerable.Range(2, ws.Dimension.End.Row - 1).Select(Function(r) String.Join(":", Enumerable.Range(1, 3).Select(Function(c) ws.Cells(r, c).Text))).ToArray
+            Assert.Equal({"Z41:口座Z41:9991", "Z42:口座Z42:9992"}, rows.Where(Function(r) r.StartsWith("Z4")).ToArray)
+            Assert.Equal("普通", Enumerable.Range(1, ws.Dimension.End.Column).Where(Function(c) ws.Cells(1, c).Text = "口座種別").Select(Function(c) ws.Cells(2, c).Text).Single)
+        End Using
     End Sub
 End Class
