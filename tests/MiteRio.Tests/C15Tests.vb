@@ -7,7 +7,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 100 運用設定（C15）：開くと運用設定（C15_UNYO）を一覧に出し、一覧で変えた設定だけを更新（F5）で C15_UNYO に書くこと。
-''' 入力可能年月日の自が至より後なら拒むこと。
+''' 入力可能年月日の自が至より後なら拒むこと。再読み込み（F6）は確かめてから一覧の変更を捨てて C15_UNYO を読み直すこと。
 ''' 画面は Main と同じく New OperationSettingsForm で作って表示し、セルはエディタを開いて入力する（表示が要る：xvfb-run）。
 ''' 更新は WebReport の契約を WebReport の DB で確かめるので、その DB のサーバ名（WR_SERVER_NAME）をこのテストの SQL Server の代替に向ける。
 ''' テストの前の C15_UNYO・C12_PROGRAM の値を覚えておき、後で戻す。
@@ -111,6 +111,19 @@ Public Class C15Tests
         Using f As OperationSettingsForm = Open()
             Edit(f, "INP_MIN_YMD", New Date(2100, 1, 1))
             Assert.Contains("入力可能年月日の範囲が正しくありません", WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(t) WaitIdle(f)))
+        End Using
+        Assert.Equal(before, Rows(s_unyoSql))
+    End Sub
+
+    <Fact>
+    Public Sub F6_DiscardsTheEditsAndReloads()
+        Dim before As String() = Rows(s_unyoSql)
+        Using f As OperationSettingsForm = Open()
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Edit(f, "TOKSK_KBN1", "Ｚ区分")
+            Assert.Equal("Ｚ区分", sh.Cells(RowOf(sh, "TOKSK_KBN1"), 3).Text)
+            Assert.Contains("表示内容を破棄して再読み込みを行います。よろしいですか？", WithMessages(f, Sub() Invoke(f, "SubF6Syori"), Sub(t) WaitIdle(f), DialogResult.Yes))
+            Assert.Equal("得意先区分1", sh.Cells(RowOf(sh, "TOKSK_KBN1"), 3).Text)
         End Using
         Assert.Equal(before, Rows(s_unyoSql))
     End Sub
