@@ -7,10 +7,10 @@ Imports Xunit
 
 ''' <summary>
 ''' 115 請求書（DL18）：締切日で請求先を検索（F1）すると、前月残高・入金・繰越・売上・今回残高が一覧に並ぶこと。
-''' 締切日の無い検索と、正・控のどちらも選ばない発行（F10）は断ること。発行（F10）そのものはプリンタの無い端末では
-''' プレビューでも何も出さない（CheckZenkaiPritner が空の名前を返し、その面は飛ばされる）ので、ここでは試さない。
+''' 締切日の無い検索と、正・控のどちらも選ばない発行（F10）は断ること。発行（F10）は選んだ請求先の請求書（正）を既定のプリンタ
+''' （プリンタの代わり stubs/printer の MiteRioPrinter、印刷した面は一時フォルダの VBReportPrinter に PNG で出る）に印刷し、請求先を発行済みにすること。
 ''' 画面は Main と同じく New FRM_DL18_001 で作って表示する（表示が要る：xvfb-run）。
-''' 会社 0001 に月末締の請求先 ZTD18 と 10 月末締（売上）・11 月末締（売上・入金）の請求累積を作り、後で消す。
+''' 会社 0001 に月末締の請求先 ZTD18（回収方法 0001）と 10 月末締（売上）・11 月末締（売上・入金）の請求累積を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
 Public Class DL18Tests
@@ -21,8 +21,8 @@ Public Class DL18Tests
     Public Sub New()
         MyBase.New("DL18", C_KAI, "ZT18", "ZTPC18", "請求書")
         FK01.gstrMyTmpDirNm = m_dir
-        Ins("M32_TOKSK", "TOKSK_CD,SEQSK_CD,TOKSK_NM1,TOKSK_NM2,TOKSK_RM,SIME_TYPE,SIME_YMD1,SIYO_KBN,GENKAKE_FL,SEK_PRN_FL,SEIQ_FL,JIGYOU_CD,SEIQ_SIM_YMD,NYUKIN_GRP_KBN,CNTER",
-            "ZTD18", "ZTD18", "Ｚ請求先", "", "Ｚ請求", 0, 99, 1, 1, 1, 0, "0001", "20261099", "", 0)
+        Ins("M32_TOKSK", "TOKSK_CD,SEQSK_CD,TOKSK_NM1,TOKSK_NM2,TOKSK_RM,SIME_TYPE,SIME_YMD1,SIYO_KBN,GENKAKE_FL,SEK_PRN_FL,SEIQ_FL,JIGYOU_CD,SEIQ_SIM_YMD,NYUKIN_GRP_KBN,KAISYU_CD1,CNTER",
+            "ZTD18", "ZTD18", "Ｚ請求先", "", "Ｚ請求", 0, 99, 1, 1, 1, 0, "0001", "20261099", "", "0001", 0)
         Ins("R12_SEIQ", "SEIQ_YMD,SEQSK_CD,TOKSK_CD,DENKU_CD,DEN_BNR_CD,KEIJO_FL,DATA_NO,ZEIOFF,IKKATUZEI,ZEI",
             "20261199", "ZTD18", "ZTD18", "510", "5", 1, 991801, 120000D, 12000D, 0D)
         Ins("R12_SEIQ", "SEIQ_YMD,SEQSK_CD,TOKSK_CD,DENKU_CD,DEN_BNR_CD,KEIJO_FL,DATA_NO,ZEIOFF,IKKATUZEI,ZEI",
@@ -109,6 +109,25 @@ Public Class DL18Tests
         Dim ds As New DataSet
         FK01.gcnnMain.ExecuteAdapter("SELECT SEIQ_FL FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'", ds, "T", New SqlParameter("@kai", C_KAI))
         Assert.Equal(0, CInt(ds.Tables("T").Rows(0)("SEIQ_FL")))
+    End Sub
+
+    <Fact>
+    Public Sub F10_PrintsTheInvoiceOfTheSelectedCustomerAndMarksItIssued()
+        FK01.gstrXlsDirNm = IO.Path.GetDirectoryName(GetType(DL18Tests).Assembly.Location)
+        Dim started As Date = Date.Now
+        Using f As FRM_DL18_001 = Open()
+            Ctl(Of CheckBox)(f, "chkPreview").Checked = False
+            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            Assert.Equal(1, sh.GetSelections().Length)     '検索のあと一覧の行は選ばれている
+            Dim m As List(Of String) = Run(f, Sub() f.btnF10.PerformClick())
+            Assert.True(m.Count = 0, String.Join("|", m))
+        End Using
+        Dim dir As New IO.DirectoryInfo(IO.Path.Combine(IO.Path.GetTempPath(), "VBReportPrinter", "MiteRioPrinter"))
+        Assert.True(dir.Exists AndAlso dir.GetFiles("請求書*.png").Any(Function(fi) fi.LastWriteTime >= started.AddSeconds(-1)), "no page printed")
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT SEIQ_FL FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'", ds, "T", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("SEIQ_FL")))
     End Sub
 
 End Class
