@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 130 売上分析表（LU41）：順位表を得意先別・売上金額で集計（F1）すると、得意先が売上の多い順に順位・構成比・前年・伸び率と共に並び、
-''' グラフに載ること。推移表は得意先ごとに月度別の売上実績・合計・月平均を前年実績と並べること。エクセル（F10）はひな形 FkHb_ListFmtLU41_売上分析表.xlsx から同じ順位とグラフの画像を書いたブックを作ること。
+''' グラフに載ること。推移表は得意先ごとに月度別の売上実績・合計・月平均を前年実績と並べること。エクセル（F10）はひな形 FkHb_ListFmtLU41_売上分析表.xlsx から同じ順位とグラフの画像を書いたブックを作ること、推移表なら月度別の実績を書いたブックを作ること。
 ''' 画面は Main と同じく New SalesAnalysisForm で作って表示する（表示が要る：xvfb-run）。保存先のダイアログには一時フォルダのファイル名で答える。
 ''' 会社 0001 に得意先 ZTA41・ZTB41 と 2098 年 11 月の売上（30,000・10,000）、ZTA41 の前年同月の売上 20,000（推移表では 2026 年 10・11 月の ZTA41 の売上 7,000・9,000 も）を作り、後で消す。
 ''' </summary>
@@ -126,22 +126,26 @@ Public Class LU41Tests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Search_Trend_SpreadsTheSalesOverTheMonths()
-        '推移表は決算期の月度で数える：2026 年 10 月・11 月度に ZTA41 の売上 7,000・9,000
+    ''' <summary>推移表は決算期の月度で数える：2026 年 10 月・11 月度に ZTA41 の売上 7,000・9,000 を作り、画面を出して推移表・2026/10～11 で集計（F1）する</summary>
+    Private Shared Function SearchTrend(ByVal PI_Form As SalesAnalysisForm) As List(Of String)
         For Each u As Object() In New Object()() {New Object() {994104, "20261015", 7000D}, New Object() {994105, "20261110", 9000D}}
             Sql("INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_YMD, DEN_NO, TOKSK_CD, SEQSK_CD, KEIJO_FL, MON_SIMYMD, CNTER) VALUES (@kai, @no, @ymd, @no, 'ZTA41', 'ZTA41', 1, @mon, 0)",
                 New SqlParameter("@no", u(0)), New SqlParameter("@ymd", u(1)), New SqlParameter("@mon", CStr(u(1)).Substring(0, 6) & "99"))
             Sql("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, KIN, ZEIOFF, GEN_ZEIOFF, SUR, CNTER) VALUES (@kai, @no, 1, 1, '510', @kin, @kin, 0, 1, 0)",
                 New SqlParameter("@no", u(0)), New SqlParameter("@kin", u(2)))
         Next
+        PI_Form.Show()
+        Application.DoEvents()
+        Ctl(Of Ctl_GcColorCombo)(PI_Form, "cboTyohyo").SelectedIndex = 1     '推移表
+        Ctl(Of Ctl_GcColorDate)(PI_Form, "txtKikanFr").Value = New Date(2026, 10, 1)
+        Ctl(Of Ctl_GcColorDate)(PI_Form, "txtKikanTo").Value = New Date(2026, 11, 1)
+        Return Run(PI_Form, Sub() Ctl(Of Button)(PI_Form, "btnSearch").PerformClick())
+    End Function
+
+    <Fact>
+    Public Sub Search_Trend_SpreadsTheSalesOverTheMonths()
         Using f As New SalesAnalysisForm()
-            f.Show()
-            Application.DoEvents()
-            Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = 1     '推移表
-            Ctl(Of Ctl_GcColorDate)(f, "txtKikanFr").Value = New Date(2026, 10, 1)
-            Ctl(Of Ctl_GcColorDate)(f, "txtKikanTo").Value = New Date(2026, 11, 1)
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(SearchTrend(f))
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
             Assert.Equal("数値0フラグ|分類コード|得意先コード|得意先略名|売上/粗利フラグ|　|項目コード|項目|2026年10月度|2026年11月度|合計|月平均",
                          String.Join("|", Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.ColumnHeader.Cells(0, c).Text)))
@@ -149,6 +153,39 @@ Public Class LU41Tests
             Assert.Contains("||ZTA41|略ZTA41||売上||売上実績|7,000|9,000|16,000|8,000", rows)
             Assert.Contains("||ZTA41|略ZTA41||売上||前年実績|0|0|0|0", rows)
             Assert.True(Ctl(Of DataVisualization.Charting.Chart)(f, "chartSuii").Series.Count > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F10_Trend_WritesTheMonthlySalesIntoTheBook()
+        Using f As New SalesAnalysisForm()
+            Assert.Empty(SearchTrend(f))
+            Assert.Empty(Run(f, Sub() f.btnF10.PerformClick(), True))
+        End Using
+        'ブックの定義された名前は消えたシートを指し、EPPlus はそれを読めない：名前を除いた写しのシートの値を読む
+        Dim file As String = Path.Combine(m_dir, "推移表_名前なし.xlsx")
+        Using src As New IO.Compression.ZipArchive(New FileStream(Path.Combine(m_dir, "得意先別売上推移表.xlsx"), FileMode.Open)),
+              dst As New IO.Compression.ZipArchive(New FileStream(file, FileMode.CreateNew), IO.Compression.ZipArchiveMode.Create)
+            For Each en As IO.Compression.ZipArchiveEntry In src.Entries
+                Using rd As Stream = en.Open(), wr As Stream = dst.CreateEntry(en.FullName).Open()
+                    If en.FullName = "xl/workbook.xml" Then
+                        Dim xml As String = New StreamReader(rd).ReadToEnd()
+                        Dim bytes As Byte() = Text.Encoding.UTF8.GetBytes(Text.RegularExpressions.Regex.Replace(xml, "<definedNames>.*?</definedNames>", "", Text.RegularExpressions.RegexOptions.Singleline))
+                        wr.Write(bytes, 0, bytes.Length)
+                    Else
+                        rd.CopyTo(wr)
+                    End If
+                End Using
+            Next
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(file))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Assert.Equal("得意先別売上推移表", ws.Name)
+            Assert.Equal("期間: 2026年10月～2026年11月", ws.Cells("C3").Text)
+            Dim rows As List(Of String) = Enumerable.Range(7, 3).Select(Function(r) String.Join("|", Enumerable.Range(3, 8).Select(Function(c) ws.Cells(r, c).Text.Trim))).ToList()
+            Assert.Equal({"得意先コード|得意先略名|区分|項目|2026年10月度|2026年11月度|合計|月平均",
+                          "ZTA41|略ZTA41|売上|前年実績|0|0|0|0",
+                          "|||売上実績|7,000|9,000|16,000|8,000"}, rows)
         End Using
     End Sub
 
