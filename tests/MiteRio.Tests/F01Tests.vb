@@ -9,7 +9,7 @@ Imports Xunit
 ''' <summary>
 ''' 119 マスタインポート（F01）：保存した項目の並び（F01_Config_Nounyu）で納入先マスタを選び、カンマ区切り UTF-8 のファイルを
 ''' 取込（F5）すると、1 行ずつ納入先（M33_NOUNYUSAKI）に書き、追加件数を知らせること。未登録の得意先コードを含むファイルは
-''' 行と列を示して断り、1 行も書かないこと。画面は Main と同じく New FRM_F01_001 で作って表示する（表示が要る：xvfb-run）。
+''' 行と列を示して断り、1 行も書かないこと。雛形出力は取込の項目を見出しに並べたブックを保存先に書くこと。画面は Main と同じく New FRM_F01_001 で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に得意先 ZTF01 を作り、納入先 ZTN01・ZTN02 と共に後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -99,4 +99,49 @@ Public Class F01Tests
         Assert.Equal(0, Nounyu().Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub OutTemplate_WritesTheImportItemsAsHeaders()
+        Dim file As String = Path.Combine(m_dir, "雛形.xlsx")
+        Dim msgs As New List(Of String)
+        Using f As New FRM_F01_001()
+            f.Show()
+            Application.DoEvents()
+            Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)(f, "cboMaster")
+            cbo.SelectedIndex = Enumerable.Range(0, cbo.Items.Count).Single(Function(i) cbo.Items(i).Text.StartsWith("納入先"))
+            '保存先のダイアログにはファイル名を入れて保存、ほかは文言を取って閉じる
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
+                            frm.Tag = "done"
+                            Dim box As Form = frm
+                            If frm.Text = "保存先のファイルを指定してください" Then
+                                box.BeginInvoke(New Action(
+                                    Sub()
+                                        box.Controls.OfType(Of ComboBox).Single(Function(c) c.Text.EndsWith("インポート雛形.xlsx")).Text = file
+                                        CType(box.AcceptButton, Button).PerformClick()
+                                    End Sub))
+                                Continue For
+                            End If
+                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                            box.BeginInvoke(New Action(AddressOf box.Close))
+                        Next
+                    End Sub
+                t.Start()
+                Try
+                    Ctl(Of Button)(f, "btnOutTemplate").PerformClick()
+                Catch ex As ComponentModel.Win32Exception When ex.Message = "Access denied"
+                    '保存したブックを Process.Start で開くのが断られる（ここでは捕まえられていない）
+                End Try
+            End Using
+        End Using
+        Assert.Empty(msgs)
+        Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(file))
+            Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Assert.Equal(New String() {"納入先コード", "納入先名１", "納入先略名", "得意先コード"},
+                         Enumerable.Range(1, ws.Dimension.End.Column).Select(Function(c) ws.Cells(1, c).Text.Trim).ToArray)
+        End Using
+    End Sub
 End Class
