@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 129 得意先元帳（LU31）：期間と請求先で集計（F1）すると、請求先ごとのシートに前残・売上明細・残高が並び、印刷（F10、プレビュー）で
-''' ひな形 FkHb_ListFmtLU31_得意先元帳.xlsx に同じ明細と残高が書かれること。エクセル（F11）は同じ元帳を得意先元帳.xlsx に書くこと。期間の無い集計は断ること。
+''' ひな形 FkHb_ListFmtLU31_得意先元帳.xlsx に同じ明細と残高が書かれること。エクセル（F11）は同じ元帳を得意先元帳.xlsx に書くこと。期間の無い集計は断ること。詳細条件（FRM_LU31_002）の OK は選んだプリンタを次の印刷のために ini に残すこと。
 ''' 画面は Main と同じく New FRM_LU31_001 で作って表示する（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
 ''' 会社 0001 に得意先 ZTU31（期首残 50,000）、期間前の売上累積 3,300、期間内の売上伝票 993111（10,000＋税 1,000）を作り、後で消す。
 ''' </summary>
@@ -156,6 +156,42 @@ Public Class LU31Tests
             Assert.Equal(New String() {"期間を指定してください"}, Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
             Assert.False(f.btnF10.Enabled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DetailDialog_OK_SavesTheChosenPrinter()
+        Using f As FRM_LU31_001 = Open()
+            Dim msgs As New List(Of String)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
+                            frm.Tag = "done"
+                            Dim box As Form = frm
+                            If TypeOf frm Is FRM_LU31_002 Then
+                                '詳細条件：プリンタの代わり MiteRioPrinter を選んで OK
+                                box.BeginInvoke(New Action(
+                                    Sub()
+                                        Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)(box, "cboPrinter")
+                                        cbo.SelectedIndex = Enumerable.Range(0, cbo.Items.Count).Single(Function(i) cbo.Items(i).Text = "MiteRioPrinter")
+                                        Ctl(Of Button)(box, "btnOk").PerformClick()
+                                    End Sub))
+                                Continue For
+                            End If
+                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                            box.BeginInvoke(New Action(AddressOf box.Close))
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnSyosai").PerformClick()
+            End Using
+            Assert.Empty(msgs)
+        End Using
+        Dim prn As String = ""
+        Assert.Equal(0, Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "FRM_LU31_001", "ZenkaiPrinterName", prn))
+        Assert.Equal("MiteRioPrinter", prn)
     End Sub
 
 End Class
