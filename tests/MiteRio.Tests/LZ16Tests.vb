@@ -10,7 +10,7 @@ Imports Xunit
 ''' <summary>
 ''' 136 予定在庫一覧表（LZ16）：倉庫・商品で集計（F1）すると、商品ごとに現在庫・発注残（発注－入荷）・受注残（受注－出荷）と
 ''' 予定在庫（現在庫＋発注残－受注残）・適正在庫との過不足が並び、印刷（F10、プレビュー）でひな形 FkHb_ListFmtLZ16_予定在庫一覧表.xlsx に同じ数量が書かれること。
-''' エクセル（F11）は一覧を予定在庫一覧表.xlsx に書くこと。倉庫 2 を空けて倉庫 3 を指定する集計は断ること。画面は Main と同じく New FRM_LZ16_001 で作って表示する（表示が要る：xvfb-run）。
+''' エクセル（F11）は一覧を予定在庫一覧表.xlsx に書くこと。倉庫 2 を空けて倉庫 3 を指定する集計は断ること。詳細設定（StockDetailSettingsForm）の OK は選んだプリンタを次の印刷のために ini に残すこと。画面は Main と同じく New FRM_LZ16_001 で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に倉庫 ZTW16・商品 ZTH16（適正在庫 15）、開始在庫 10、発注 994601（8、入荷済み 3）、受注 994602（6、出荷済み 2）を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -150,6 +150,42 @@ Public Class LZ16Tests
             Assert.Equal(New String() {"倉庫3を指定する場合は倉庫2を指定してください"}, Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
             Assert.False(f.btnF10.Enabled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DetailDialog_OK_SavesTheChosenPrinter()
+        Using f As FRM_LZ16_001 = Open()
+            Dim msgs As New List(Of String)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
+                            frm.Tag = "done"
+                            Dim box As Form = frm
+                            If TypeOf frm Is StockDetailSettingsForm Then
+                                '詳細設定：プリンタの代わり MiteRioPrinter を選んで OK
+                                box.BeginInvoke(New Action(
+                                    Sub()
+                                        Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)(box, "cboPrinter")
+                                        cbo.SelectedIndex = Enumerable.Range(0, cbo.Items.Count).Single(Function(i) cbo.Items(i).Text = "MiteRioPrinter")
+                                        Ctl(Of Button)(box, "btnOk").PerformClick()
+                                    End Sub))
+                                Continue For
+                            End If
+                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                            box.BeginInvoke(New Action(AddressOf box.Close))
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnSyosai").PerformClick()
+            End Using
+            Assert.Empty(msgs)
+        End Using
+        Dim prn As String = ""
+        Assert.Equal(0, Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "FRM_LZ16_001", "ZenkaiPrinterName", prn))
+        Assert.Equal("MiteRioPrinter", prn)
     End Sub
 
 End Class
