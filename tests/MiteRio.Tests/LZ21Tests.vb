@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 137 商品損益一覧表（LZ21）：基準日の期間と商品で集計（F1）すると、商品ごとに繰越・仕入・売上・残高と売上原価・損益・利益率が並び、
-''' 印刷（F10、プレビュー）でひな形 FkHb_ListFmtLZ21_商品損益一覧表.xlsx に同じ値が書かれること。エクセル（F11）は一覧を損益一覧表.xlsx に書くこと。在庫開始日より前の期間は断ること。
+''' 印刷（F10、プレビュー）でひな形 FkHb_ListFmtLZ21_商品損益一覧表.xlsx に同じ値が書かれること。エクセル（F11）は一覧を損益一覧表.xlsx に書くこと。在庫開始日より前の期間は断ること。詳細設定（FRM_LZ21_002）の OK は選んだプリンタを次の印刷のために ini に残すこと。
 ''' 画面は Main と同じく New FRM_LZ21_001 で作って表示する（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
 ''' 会社 0001 に倉庫 ZTW21・商品 ZTH21 と開始在庫 10、12 月の仕入 992101（6 個 600）・売上 992102（4 個 800）とその入出庫を作り、後で消す。
 ''' </summary>
@@ -150,6 +150,42 @@ Public Class LZ21Tests
             Assert.Equal(New String() {"在庫開始日：2026/04/01 移行の日付を指定してください"}, Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
             Assert.False(f.btnF10.Enabled)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub DetailDialog_OK_SavesTheChosenPrinter()
+        Using f As FRM_LZ21_001 = Open("20261201")
+            Dim msgs As New List(Of String)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
+                            frm.Tag = "done"
+                            Dim box As Form = frm
+                            If TypeOf frm Is FRM_LZ21_002 Then
+                                '詳細設定：プリンタの代わり MiteRioPrinter を選んで OK
+                                box.BeginInvoke(New Action(
+                                    Sub()
+                                        Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)(box, "cboPrinter")
+                                        cbo.SelectedIndex = Enumerable.Range(0, cbo.Items.Count).Single(Function(i) cbo.Items(i).Text = "MiteRioPrinter")
+                                        Ctl(Of Button)(box, "btnOk").PerformClick()
+                                    End Sub))
+                                Continue For
+                            End If
+                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                            box.BeginInvoke(New Action(AddressOf box.Close))
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnSyosai").PerformClick()
+            End Using
+            Assert.Empty(msgs)
+        End Using
+        Dim prn As String = ""
+        Assert.Equal(0, Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "FRM_LZ21_001", "ZenkaiPrinterName", prn))
+        Assert.Equal("MiteRioPrinter", prn)
     End Sub
 
 End Class
