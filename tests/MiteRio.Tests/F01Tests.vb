@@ -130,11 +130,7 @@ Public Class F01Tests
                         Next
                     End Sub
                 t.Start()
-                Try
-                    Ctl(Of Button)(f, "btnOutTemplate").PerformClick()
-                Catch ex As ComponentModel.Win32Exception When ex.Message = "Access denied"
-                    '保存したブックを Process.Start で開くのが断られる（ここでは捕まえられていない）
-                End Try
+                Ctl(Of Button)(f, "btnOutTemplate").PerformClick()
             End Using
         End Using
         Assert.Empty(msgs)

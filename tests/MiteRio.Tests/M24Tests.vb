@@ -184,9 +184,9 @@ Public Class M24Tests
     <Fact>
     Public Sub ExcelOutput_WritesTheAccountsInTheRange()
         Dim file As String = Path.Combine(m_dir, "口座.xlsx")
-        '開くのはファイルを渡された外のプログラム（Process.Start が断られるとそのメッセージが出る）
+        '書いたブックは COM08_OpenFile（xdg-open）に渡り、メッセージは出ない
         Dim msgs As List(Of String) = Output("btnExcel", file)
-        Assert.True(msgs.All(Function(m) m.Contains("Access denied")), String.Join("|", msgs))
+        Assert.Empty(msgs)
         Using pkg As New OfficeOpenXml.ExcelPackage(New FileInfo(file))
             Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets(1)
             Dim rows As String() = Enumerable.Range(2, ws.Dimension.End.Row - 1).Select(Function(r) String.Join(":", Enumerable.Range(1, 3).Select(Function(c) ws.Cells(r, c).Text))).ToArray

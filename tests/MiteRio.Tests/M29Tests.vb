@@ -150,8 +150,8 @@ Public Class M29Tests
                 t.Start()
                 Invoke(f, "SubF10Syori")
             End Using
-            '開くのはファイルを渡された外のプログラム（Process.Start が断られるとそのメッセージが出る）
-            Assert.True(msgs.All(Function(m) m.Contains("Access denied")), String.Join("|", msgs))
+            '書いたブックは COM08_OpenFile（xdg-open）に渡り、メッセージは出ない
+            Assert.Empty(msgs)
         End Using
         Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(IO.Path.Combine(m_dir, "担当者リスト.xlsx")))
             Dim ws As OfficeOpenXml.ExcelWorksheet = pkg.Workbook.Worksheets(1)
