@@ -10,7 +10,7 @@ Imports Xunit
 ''' <summary>
 ''' 031 月次元帳（LU33）：請求の月次元帳を集計すると請求先の月ごとの売上・入金・残高が一覧に出ること、印刷（F10、プレビュー）で
 ''' ひな形 FkHb_ListFmtLU33_月次元帳.xlsx（setup/ から bin/ へ）に書かれること。画面は Main と同じく New MonthlyLedgerForm で
-''' 作って表示し、期間・請求先を入れて集計ボタン・F10 を押す（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
+''' 作って表示し、期間・請求先を入れて集計ボタン・F10・F11（エクセル：一覧を 月次元帳.xlsx に書く）を押す（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
 ''' 会社 0001 に請求先 ZTM01（開始残高 50,000・2098/12 の売上 100,000＋税 10,000 と入金 30,000）を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -61,6 +61,11 @@ Public Class LU33Tests
                     Sub()
                         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                             If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                            Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                            If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                                frm.BeginInvoke(New Action(AddressOf save.PerformClick))   '保存先は示されたまま（一時フォルダの帳票名）
+                                Continue For
+                            End If
                             If TypeOf frm Is FRM_COM01_Preview Then
                                 previews += 1
                                 CType(frm, FRM_COM01_Preview).ExcelOutDirect()
@@ -118,6 +123,20 @@ Public Class LU33Tests
             Assert.Contains("130,000", vals)                  '2098/12 の残高
             Assert.Contains(vals, Function(v) v.StartsWith("期間: 2098/12/01～2098/12/31 請求先: ZTM01"))    '条件
             Assert.DoesNotContain(vals, Function(v) v.StartsWith("**"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheListIntoABook()
+        Dim previews As Integer
+        '保存のあと開くブックは xdg-open に渡る
+        Assert.Empty(Run(Sub(f) f.btnF11.PerformClick(), previews))
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "月次元帳.xlsx")))
+            Dim vals As List(Of String) = pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim).ToList()
+            Assert.Contains("2098/12/01～2098/12/31", vals)
+            Assert.Contains("110,000", vals)
+            Assert.Contains("130,000", vals)
+            Assert.Contains(vals, Function(v) v.Contains("請求先: ZTM01"))
         End Using
     End Sub
 
