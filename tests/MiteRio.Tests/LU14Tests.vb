@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 033 請求推移表（LU14）：締切日の範囲と請求先で検索すると、締日ごとの請求（売上・入金・今回請求額）が一覧に出ること、
-''' 印刷（F10、プレビュー）でひな形 FkHb_ListFmtLU14_請求推移表.xlsx（setup/ から bin/ へ）に書かれること。
+''' 印刷（F10、プレビュー）でひな形 FkHb_ListFmtLU14_請求推移表.xlsx（setup/ から bin/ へ）に、エクセル（F11）で一覧のままブックに書かれること。
 ''' 画面は Main と同じく New BillingTrendForm で作って表示し、条件を入れて検索ボタン・F10 を押す（表示が要る：xvfb-run）。
 ''' プレビューは開いたところで Excel に書き出して閉じる。会社 0001 に請求先 ZTS01（2098/11 締の売上 50,000＋税、2098/12 締の売上 100,000＋税と
 ''' 入金 30,000）を作り、後で消す。
@@ -65,6 +65,11 @@ Public Class LU14Tests
                     Sub()
                         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                             If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                            Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                            If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                                frm.BeginInvoke(New Action(AddressOf save.PerformClick))   '保存先は示されたまま（一時フォルダの帳票名）
+                                Continue For
+                            End If
                             If TypeOf frm Is FRM_COM01_Preview Then
                                 previews += 1
                                 CType(frm, FRM_COM01_Preview).ExcelOutDirect()
@@ -124,6 +129,22 @@ Public Class LU14Tests
         Assert.Contains("2098/12/31", vals)
         Assert.Contains("135,000", vals)                  '2098/12/31 締の今回請求額
         Assert.DoesNotContain(vals, Function(v) v.StartsWith("**"))
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheTrendIntoABook()
+        Dim previews As Integer
+        '保存のあと開くブックは xdg-open に渡る
+        Assert.Empty(Run(Sub(f) f.btnF11.PerformClick(), previews))
+        Dim vals As New List(Of String)
+        Using pkg As New ExcelPackage(New FileInfo(Directory.GetFiles(m_dir, "*.xlsx").Single()))
+            For Each ws As ExcelWorksheet In pkg.Workbook.Worksheets
+                vals.AddRange(ws.Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim))
+            Next
+        End Using
+        Assert.Contains("2098/12/31", vals)
+        Assert.Contains("55,000", vals)
+        Assert.Contains("135,000", vals)
     End Sub
 
 End Class
