@@ -9,7 +9,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 041 未払金元帳（LS34）：期間と仕入先で集計すると、支払先の仕入・支払の明細と残高が一覧に出ること、印刷（F10、プレビュー）で
-''' ひな形 FkHb_ListFmtLS34_未払金元帳.xlsx（setup/ から bin/ へ）に書かれること。画面は Main と同じく New FRM_LS34_001 で作って表示し、
+''' ひな形 FkHb_ListFmtLS34_未払金元帳.xlsx（setup/ から bin/ へ）に、エクセル（F11）で一覧のまま 未払金元帳.xlsx に書かれること。画面は Main と同じく New FRM_LS34_001 で作って表示し、
 ''' 期間・仕入先を入れて集計ボタン・F10 を押す（表示が要る：xvfb-run）。プレビューは開いたところで Excel に書き出して閉じる。
 ''' 会社 0001 に仕入先 ZTP34、2098/12/05 の仕入 993401（未払金の伝区 114、20,000＋税 2,000）と 12/20 の支払 993402（伝区 310、未払金 5,000）、開始時の未払残高 1,000 を作り、後で消す。
 ''' </summary>
@@ -73,6 +73,11 @@ Public Class LS34Tests
                     Sub()
                         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                             If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
+                            Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                            If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                                frm.BeginInvoke(New Action(AddressOf save.PerformClick))   '保存先は示されたまま（一時フォルダの帳票名）
+                                Continue For
+                            End If
                             If TypeOf frm Is FRM_COM01_Preview Then
                                 previews += 1
                                 CType(frm, FRM_COM01_Preview).ExcelOutDirect()
@@ -138,6 +143,22 @@ Public Class LS34Tests
         Assert.Contains("5,000", vals)                    '支払額
         Assert.Contains(vals, Function(v) v.StartsWith("期間: 2098/12/01～2098/12/31 支払先: ZTP34"))    '条件
         Assert.DoesNotContain(vals, Function(v) v.StartsWith("**"))
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheLedgerIntoABook()
+        Dim previews As Integer
+        '保存のあと開くブックは xdg-open に渡る
+        Assert.Empty(Run(Sub(f) f.btnF11.PerformClick(), previews))
+        Dim vals As New List(Of String)
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "未払金元帳.xlsx")))
+            For Each ws As ExcelWorksheet In pkg.Workbook.Worksheets
+                vals.AddRange(ws.Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim))
+            Next
+        End Using
+        Assert.Contains("993401", vals)
+        Assert.Contains("21,000", vals)
+        Assert.Contains(vals, Function(v) v.Contains("支払先: ZTP34"))
     End Sub
 
 End Class
