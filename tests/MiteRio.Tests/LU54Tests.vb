@@ -1,12 +1,14 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
+Imports System.IO
 Imports FarPoint.Win.Spread
+Imports OfficeOpenXml
 Imports Xunit
 
 ''' <summary>
 ''' 047 伝票リレー一覧表（LU54）：受注を基準に受注No の範囲（その受注の番号～同じ番号）で集計すると、その受注の明細と、
-''' リレー表示（売上）でその受注から立った売上の伝票No を出すこと。受注No の範囲が逆なら断ること。
+''' リレー表示（売上）でその受注から立った売上の伝票No を出すこと、エクセル（F11）で同じ一覧を 伝票リレー一覧表.xlsx に書くこと。受注No の範囲が逆なら断ること。
 ''' 画面は New FRM_LU54_001 で作って表示し、集計ボタンの処理を呼ぶ（表示が要る：xvfb-run）。
 ''' 会社 0001 に得意先 ZT54C・商品 ZT54H、受注（データNo・受注No 990054）とその受注の売上（データNo・伝票No 990054）を作り、後で消す。
 ''' </summary>
@@ -43,8 +45,8 @@ Public Class LU54Tests
             Where(Function(m) Not String.IsNullOrEmpty(m)).ToList()
     End Function
 
-    <Fact>
-    Public Sub OrderNoRange_ShowsTheOrderAndItsSale()
+    ''' <summary>得意先・商品・受注 990054 とその売上を作る</summary>
+    Private Shared Sub Seed()
         For Each sql As String In New String() {
                 "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, TUKA_CD, CNTER) VALUES (@kai, 'ZT54C', 'ZT54C', 'Ｚリレー先', 'Ｚリレー先', 'JPY', 0)",
                 "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, TANKA_FL, SIYO_KBN, TUKA_CD, CNTER) VALUES (@kai, 'ZT54H', 'Ｚリレー品', 'Ｚリレー品', 'P', 1, 'JPY', 0)",
@@ -54,6 +56,11 @@ Public Class LU54Tests
                 "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN, JDATA_NO, JMEI_SEQ, CNTER) VALUES (@kai, 990054, 1, 1, '510', 'ZT54H', 'Ｚリレー品', 5, 1000, 5000, 990054, 1, 0)"}
             Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI)))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub OrderNoRange_ShowsTheOrderAndItsSale()
+        Seed()
         Using f As New FRM_LU54_001()
             f.Show()
             Application.DoEvents()
@@ -64,6 +71,36 @@ Public Class LU54Tests
             Assert.Contains("Ｚリレー品", cells)
             Assert.Contains("5,000", cells)
             Assert.Contains("2026/12/12", cells)       'リレー（売上）の日付
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F11_WritesTheListIntoABook()
+        Seed()
+        FK01.gstrMyTmpDirNm = m_dir
+        Using f As New FRM_LU54_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "990054", "990054"))
+            '保存先のダイアログは示されたファイル名（一時フォルダの帳票名）のまま「保存」し、保存のあと開くブックは xdg-open に渡る
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog")).ToList()
+                            Dim save As Button = frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Save")
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                        Next
+                    End Sub
+                t.Start()
+                Assert.Empty(WithMessages(f, Sub() f.btnF11.PerformClick(), Sub(texts) Application.DoEvents()).Where(Function(m) Not String.IsNullOrEmpty(m)))
+            End Using
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "伝票リレー一覧表.xlsx")))
+            Dim vals As List(Of String) = pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim).ToList()
+            Assert.Contains("990054", vals)
+            Assert.Contains("Ｚリレー品", vals)
+            Assert.Contains("2026/12/12", vals)
+            Assert.Contains(vals, Function(v) v.StartsWith("受注No:") AndAlso v.Contains("990054～"))      '条件
         End Using
     End Sub
 
