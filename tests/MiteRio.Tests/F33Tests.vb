@@ -1,12 +1,14 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
+Imports System.IO
 Imports FarPoint.Win.Spread
+Imports OfficeOpenXml
 Imports Xunit
 
 ''' <summary>
 ''' 043 ロット情報変更処理（F33）：LOTNo で検索（F1）するとそのロットの情報を出し、実行（F5）で R33_LOT を書き換えて
-''' 変更前と変更後を R33_LOT_RIREKI に残すこと。履歴画面（F10 の FRM_F33_002）の表示でその変更を出すこと。LOTNo 無しの検索は断ること。
+''' 変更前と変更後を R33_LOT_RIREKI に残すこと。履歴画面（F10 の FRM_F33_002）の表示でその変更を出すこと。エクセル出力画面（F11 の FRM_F33_003）は商品の範囲のロットを LOT情報一覧.xlsx に書くこと。LOTNo 無しの検索は断ること。
 ''' 画面は Main と同じく New FRM_F33_001 で作って表示し、検索ボタン・F キーの処理を呼ぶ（表示が要る：xvfb-run）。
 ''' 会社 0001 にロット（LOT連番 990033、LOTNo ZT33LOT）とその倉庫別の行を作り、後で消す。
 ''' </summary>
@@ -107,6 +109,37 @@ Public Class F33Tests
             Assert.Equal("990033", sh.Cells(0, 0).Text.Trim)
             Assert.Equal("Ｚ規格新", sh.Cells(0, 4).Text.Trim)   '変更後
             Assert.Equal("Ｚ規格旧", sh.Cells(1, 4).Text.Trim)   '変更前
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Excel_WritesTheLotsOfTheProductRange()
+        AddLot()
+        FK01.gstrMyTmpDirNm = m_dir
+        Using f As New FRM_F33_003()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtHinCdFr").Text = "ZT33H"
+            Ctl(Of Control)(f, "txtHinCdTo").Text = "ZT33H"
+            '保存先のダイアログは示されたファイル名（一時フォルダの帳票名）のまま「保存」する。保存のあとブックを開く Process.Start(ファイル) が
+            'Mono で失敗して出すメッセージは問わない（ブックは書き終えている）
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog")).ToList()
+                            Dim save As Button = frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Save")
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                        Next
+                    End Sub
+                t.Start()
+                WithMessages(f, Sub() Invoke(f, "btnExcel_Click", f, EventArgs.Empty), Sub(texts) Application.DoEvents())
+            End Using
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "LOT情報一覧.xlsx")))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Dim rows As List(Of String) = Enumerable.Range(1, ws.Dimension.End.Row).Select(Function(r) String.Join("|", Enumerable.Range(1, ws.Dimension.End.Column).Select(Function(c) ws.Cells(r, c).Text.Trim))).ToList()
+            Assert.Contains(rows, Function(r) r.Contains("商品Fr:ZT33H"))
+            Assert.Equal("ZT33LOT|990033|2026/12/01||Ｚ規格旧|Ｚ備考||個||120.00|0.00|2027/06/01||ZT33H||仕入|", rows.Last())
         End Using
     End Sub
 
