@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 009 マスタ締日変更（F71）：請求先の締日を 20日から末日に変えて実行（F5）すると、請求先マスタの締日が変わり、まだ締めていない
-''' 売上の請求締日が新しい締日で付け直され、実行ログが書かれること。変更後の締日に合わない変更後初回締日は断られること。
+''' 売上の請求締日が新しい締日で付け直され、実行ログが書かれること。変更後の締日に合わない変更後初回締日は断られること。入力中の F6 は確認のうえ何も書かずに対象指定へ戻ること。
 ''' 画面は Main と同じく New ClosingDateChangeForm で作って表示し、請求先コードを入れて Enter、新しい締日・変更後初回締日を入れて
 ''' F5 の処理を呼ぶ（表示が要る：xvfb-run）。会社 0001 の請求先 ZT71C と売上 997101（2098/12/25、請求締日 2099/01/20）を作り（末日の締日は 99 で書かれる）、後で消す。
 ''' </summary>
@@ -90,6 +90,27 @@ Public Class F71Tests
         Assert.Contains("変更後初回締日が、変更後の締日条件に合致していません。", texts)
         Assert.Equal("20", Scalar("SELECT SIME_YMD1 FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZT71C'"))
         Assert.Equal("20990120", Scalar("SELECT SIME_YMD FROM D11_URI_HD WHERE KAISYA_CD = @kai AND DATA_NO = 997101"))
+    End Sub
+
+    <Fact>
+    Public Sub F6_DropsTheInputAndReturnsToTheKey()
+        Using f As New ClosingDateChangeForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_ColorRadio)(f, "radMstType_Seiq").Checked = True
+            Dim cd As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTargetCd")
+            cd.Text = "ZT71C"
+            cd.Modified = True
+            Invoke(f, "txtTargetCd_KeyDown", cd, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Assert.True(f.btnF5.Enabled)
+            Assert.Equal(New String() {"入力内容を破棄し、対象指定へ戻ります。よろしいですか？"},
+                         WithMessages(f, Sub() Invoke(f, "SubF6Syori"), Sub(t) Application.DoEvents(), DialogResult.Yes).Where(Function(m) m IsNot Nothing AndAlso m.StartsWith("入力内容")).ToArray)
+            Assert.False(f.btnF5.Enabled)
+            Assert.False(Ctl(Of Control)(f, "grpSyousai").Visible)
+            Assert.True(cd.Enabled)
+        End Using
+        Assert.Equal("20", Scalar("SELECT SIME_YMD1 FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZT71C'"))
     End Sub
 
 End Class
