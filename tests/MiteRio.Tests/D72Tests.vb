@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' 022 入金振替処理（D72）：振替元の入金伝票No を入れて Enter すると、その請求先の入金グループの請求先が振替先の一覧に出て、
 ''' 振替額を入れて更新（F5）すると振替元から振替先への振替伝票（振替元 DATA_NO を親に持つ入金）が書かれること。
-''' 入金グループの無い請求先の入金は断ること。画面は Main と同じく New DepositTransferForm で作って表示し、伝票No を入れて
+''' 「請求額を振替額に設定」は振替元以外の行の振替額を請求額（開始残高から）にすること。入金グループの無い請求先の入金は断ること。画面は Main と同じく New DepositTransferForm で作って表示し、伝票No を入れて
 ''' Enter の処理、振替額のセルのエディタ、F5 の処理を呼ぶ（表示が要る：xvfb-run）。会社 0001 で入金グループ Z7 の請求先 ZT72A・ZT72B、グループ無しの ZT72N、
 ''' その入金伝票 997201（ZT72A、10,000円）・997202（ZT72N）を作り、後で消す。
 ''' </summary>
@@ -43,6 +43,7 @@ Public Class D72Tests
                                               "DELETE FROM DR72_NYUKN_BD_LOG WHERE KAISYA_CD = @kai AND DATA_NO IN (SELECT DATA_NO FROM DR71_NYUKN_HD_LOG WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZT72%')",
                                               "DELETE FROM DR71_NYUKN_HD_LOG WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZT72%'",
                                               "DELETE FROM R14_URINYUKNMAE WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZT72%'",
+                                              "DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'ZT72%'",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT72%'",
                                               "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
                                               "DELETE FROM C14_ACTIVE_PG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'"}
@@ -96,6 +97,23 @@ Public Class D72Tests
         Assert.Equal(2, rows.Count)
         Assert.Equal(-4000D, rows("ZT72A"))
         Assert.Equal(4000D, rows("ZT72B"))
+    End Sub
+
+    <Fact>
+    Public Sub SetAllFurikaeKin_CopiesTheBilledAmountToTheOtherCustomers()
+        For Each cd As String In New String() {"ZT72A", "ZT72B"}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M63_SEQSK_ZAN (KAISYA_CD, SEQSK_CD, ST_SEZN_YMD, ST_SEZN_KIN, CNTER) VALUES (@kai, @cd, '20260331', 3000, 0)", 0,
+                New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", cd))))
+        Next
+        Using f As New DepositTransferForm()
+            Assert.Empty(EnterDenNo(f, "997201"))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "EntrySpread").ActiveSheet
+            Assert.Equal("3,000", sh.Cells(1, 3).Text.Trim)
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSetAllFurikaeKin").PerformClick(), Sub(t) Application.DoEvents()))
+            '振替額（列 4）：ZT72B は請求額、振替元 ZT72A の行はその合計のマイナス
+            Assert.Equal(New String() {"ZT72A", "3,000", "-3,000"}, {sh.Cells(0, 0).Text.Trim, sh.Cells(0, 3).Text.Trim, sh.Cells(0, 4).Text.Trim})
+            Assert.Equal(New String() {"ZT72B", "3,000"}, {sh.Cells(1, 0).Text.Trim, sh.Cells(1, 4).Text.Trim})
+        End Using
     End Sub
 
     <Fact>
