@@ -5,7 +5,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 011 仕入更新履歴照会（DR31、参照）：データNo で開くとその仕入伝票の現在の件名・合計・メモの有無が出ること、伝票No を入れて Enter の後
-''' |&lt; &gt; で更新履歴を順に見られ、メモのボタンでその版のメモが出ること、伝票の無いデータNo は断ること。
+''' |&lt; &gt; で更新履歴を順に見られ、メモのボタンでその版のメモが、海外の仕入先の伝票では入荷地の表示ボタンでその入荷地が出ること、伝票の無いデータNo は断ること。
 ''' 画面は Main と同じく New PurchaseHistoryForm で作り、データNo は起動引数（呼出し元・データNo）で渡して表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 で仕入伝票 993101（現在、円建て）とその履歴（新規・修正後）を明細1行つきで入れ、後で消す。
 ''' </summary>
@@ -24,6 +24,7 @@ Public Class DR31Tests
         For Each tbl As String In New String() {"DR32_SIR_BD_LOG", "DR31_SIR_HD_LOG", "D32_SIR_BD", "D31_SIR_HD"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO = @no", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_NO))
         Next
+        FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = 'ZT31R'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -105,6 +106,34 @@ Public Class DR31Tests
             Ctl(Of Button)(f, "btnMoveNext").PerformClick()
             Assert.Equal("修正後", Ctl(Of Label)(f, "lblLogFl").Text)
             Assert.Equal("修正件名", Ctl(Of Label)(f, "lblKenmei").Text.Trim)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShipViaButton_ShowsTheSlipsShipVia()
+        AddHd("D31_SIR_HD", 0, #12/11/2098 9:00:00 AM#, "修正件名", "修正メモ")
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("UPDATE D31_SIR_HD SET SHIP_VIA = 'Ｚ入荷地' WHERE KAISYA_CD = @kai AND DATA_NO = @no", 0,
+            New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_NO))))
+        '入荷地の行（海外）は海外の仕入先の伝票にだけ出る
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, GAIKOKU_FL, TUKA_CD, CNTER, TRK_YMD, MNT_YMD) VALUES (@kai, 'ZT31R', 'ZT31R', 'Ｚ海外', 'Ｚ海外', 1, 'JPY', 0, GETDATE(), GETDATE())", 0,
+            New SqlParameter("@kai", C_KAI))))
+        Using f As New PurchaseHistoryForm()
+            Assert.Empty(Open(f))
+            Dim shown As String = Nothing
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If TypeOf frm Is ShipViaViewForm AndAlso frm.Visible AndAlso shown Is Nothing Then
+                                shown = Ctl(Of Label)(frm, "lblMemo").Text
+                                frm.BeginInvoke(New Action(AddressOf frm.Close))
+                            End If
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnShipVia").PerformClick()
+            End Using
+            Assert.Equal("Ｚ入荷地", shown)
         End Using
     End Sub
 
