@@ -1,13 +1,15 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
+Imports System.IO
 Imports System.Reflection
 Imports FarPoint.Win.Spread
+Imports OfficeOpenXml
 Imports Xunit
 
 ''' <summary>
 ''' 002 通貨登録（M65）：一覧で通貨を追加・変更・削除して登録（F5）すると M65_TUKA に書かれること、商品で使われている通貨の
-''' 削除は断られること。画面は Main と同じく New FRM_M65_001 で作って表示し（Application.Run での表示は FormInputTests）、
+''' 削除は断られること。エクセル（F10）は通貨の一覧をひな形 FkHb_ListFmtMst.xlsm の形で 通貨リスト.xlsx に書くこと。画面は Main と同じく New FRM_M65_001 で作って表示し（Application.Run での表示は FormInputTests）、
 ''' セルのエディタで入力し、削除のチェックは一覧のボタンの処理を通して F5 の処理を呼ぶ（表示が要る：xvfb-run）。
 ''' 会社 0001 の通貨 ZT で始まる行と商品 ZT65H を作り、後で消す。
 ''' </summary>
@@ -103,6 +105,37 @@ Public Class M65Tests
         Assert.Equal(2, rows.Count)
         Assert.Equal("Ａ通貨改/$/1", rows("ZTA"))     '更新回数が増える
         Assert.Equal("Ｃ通貨/C$/0", rows("ZTC"))
+    End Sub
+
+    <Fact>
+    Public Sub F10_WritesTheCurrenciesIntoABook()
+        AddTuka("ZTA", "Ａ通貨")
+        FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(M65Tests).Assembly.Location)   'テンプレート FkHb_ListFmtMst.xlsm のある bin/
+        FK01.gstrMyTmpDirNm = m_dir
+        Using f As New FRM_M65_001()
+            f.Show()
+            WaitIdle(f)
+            '保存先のダイアログは示されたファイル名（一時フォルダの 通貨リスト）のまま「保存」する
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog")).ToList()
+                            Dim save As Button = frm.Controls.OfType(Of Button).First(Function(b) b.Text = "Save")
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                        Next
+                    End Sub
+                t.Start()
+                '保存のあとブックを開く Process.Start(ファイル) は Mono では失敗してメッセージが出る（ブックは書き終えている）ので、文言は問わない
+                WithMessages(f, Sub() Invoke(f, "SubF10Syori"), Sub(texts) WaitIdle(f))
+            End Using
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "通貨リスト.xlsx")))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Dim rows As List(Of String) = Enumerable.Range(1, ws.Dimension.End.Row).Select(Function(r) String.Join("|", Enumerable.Range(1, ws.Dimension.End.Column).Select(Function(c) ws.Cells(r, c).Text.Trim))).ToList()
+            Assert.Equal("通貨コード|通貨名称|通貨記号|単価小数点以下桁数|金額小数点以下桁数|登録日時|更新日時|入力担当者|更新回数", rows(0))
+            Dim zta As String() = rows.Single(Function(r) r.StartsWith("ZTA|")).Split("|"c)
+            Assert.Equal(New String() {"ZTA", "Ａ通貨", "$", "2", "2", "0"}, zta.Take(5).Concat({zta(8)}).ToArray)
+        End Using
     End Sub
 
     <Fact>
