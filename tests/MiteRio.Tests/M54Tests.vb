@@ -1,6 +1,7 @@
 Option Explicit On
 
 Imports System.Data.SqlClient
+Imports System.IO
 Imports System.Reflection
 Imports FarPoint.Win.Spread
 Imports Xunit
@@ -8,7 +9,7 @@ Imports Xunit
 ''' <summary>
 ''' 015 得意先別商品単価登録（M54）：得意先を入れて単価入力へ進むとその得意先の単価が一覧に出て、商品を足して売上単価（抜）を入れると
 ''' 課税売上の税率で（込）が付き、削除のチェックとともに更新（F5）で M54_TOKSK_HIN_TNK に書かれること。掛率の一括設定が一覧の全行の掛率を
-''' 得意先掛率にして、更新で書かれること。画面は Main と同じく（得意先・課税のクラスを作って）New FRM_M54_001 で作って表示し、
+''' 得意先掛率にして、更新で書かれること。出力（F10 の FRM_M54_002）のテキストはその得意先の単価をファイルに書くこと。画面は Main と同じく（得意先・課税のクラスを作って）New FRM_M54_001 で作って表示し、
 ''' セルのエディタで入力して F5 の処理を呼ぶ（表示が要る：xvfb-run）。会社 0001 の得意先 ZT54C と商品 ZT54A・ZT54B（課税売上 10%）を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -109,6 +110,58 @@ Public Class M54Tests
         Dim rows As Dictionary(Of String, String) = Prices()
         Assert.Equal(1, rows.Count)
         Assert.Equal("0/1000/1100", rows("ZT54B"))
+    End Sub
+
+    <Fact>
+    Public Sub F10_TextOutput_WritesTheCustomersPrices()
+        Dim file As String = Path.Combine(m_dir, "単価.txt")
+        FK01.gstrXlsDirNm = Path.GetDirectoryName(GetType(M54Tests).Assembly.Location)   'テンプレート FkHb_ListFmtMst.xlsm のある bin/
+        Dim msgs As New List(Of String)
+        Using f As New FRM_M54_001()
+            Assert.Empty(Kakutei(f))
+            Dim sw As Stopwatch = Stopwatch.StartNew()
+            '出力設定（FRM_M54_002）でテキスト、出力項目（MasterOutputForm）で全項目・ファイル名を入れて出力し、メッセージのあと出力設定を閉じる
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
+                            Dim box As Form = frm
+                            If TypeOf frm Is FRM_M54_002 Then
+                                If msgs.Count = 0 Then
+                                    box.Tag = "done"
+                                    box.BeginInvoke(New Action(Sub() Ctl(Of Button)(box, "btnText").PerformClick()))
+                                End If
+                            ElseIf TypeOf frm Is MasterOutputForm Then
+                                box.Tag = "done"
+                                box.BeginInvoke(New Action(
+                                    Sub()
+                                        Ctl(Of Button)(box, "btnAllSelect").PerformClick()
+                                        Ctl(Of Control)(box, "txtFileNm").Text = file
+                                        Ctl(Of Button)(box, "btnOutput").PerformClick()
+                                    End Sub))
+                            Else
+                                Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                                box.Tag = "done"
+                                box.BeginInvoke(New Action(AddressOf box.Close))
+                            End If
+                        Next
+                        If msgs.Count > 0 OrElse sw.Elapsed.TotalSeconds > 10 Then     '出力が終わらなければ 10 秒で閉じる
+                            For Each frm As Form In Application.OpenForms.OfType(Of FRM_M54_002).Where(Function(x) x.Visible).ToList()
+                                frm.BeginInvoke(New Action(AddressOf frm.Close))
+                            Next
+                        End If
+                    End Sub
+                t.Start()
+                Invoke(f, "SubF10Syori")
+            End Using
+        End Using
+        Assert.Equal({"出力しました"}, msgs.ToArray)
+        Dim lines As String() = IO.File.ReadAllLines(file, Text.Encoding.GetEncoding("shift_jis")).Where(Function(l) l.Contains("ZT54")).ToArray
+        Assert.Equal(1, lines.Length)
+        Assert.Equal({"ZT54C", "Ｚ単価先", "ZT54A", "ZT54A"}, lines(0).Split(ChrW(9)).Take(4).ToArray)
+        Assert.Equal({"500.00", "550.00"}, lines(0).Split(ChrW(9)).Skip(8).ToArray)      '売上単価（抜）・（込）
     End Sub
 
     <Fact>
