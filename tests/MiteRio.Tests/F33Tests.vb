@@ -121,8 +121,8 @@ Public Class F33Tests
             Application.DoEvents()
             Ctl(Of Control)(f, "txtHinCdFr").Text = "ZT33H"
             Ctl(Of Control)(f, "txtHinCdTo").Text = "ZT33H"
-            '保存先のダイアログは示されたファイル名（一時フォルダの帳票名）のまま「保存」する。保存のあとブックを開く Process.Start(ファイル) が
-            'Mono で失敗して出すメッセージは問わない（ブックは書き終えている）
+            '保存先のダイアログは示されたファイル名（一時フォルダの帳票名）のまま「保存」する。保存のあとブックは COM08_OpenFile（xdg-open）に渡る。
+            'メッセージは問わない
             Using t As New Timer With {.Interval = 200}
                 AddHandler t.Tick,
                     Sub()

@@ -125,7 +125,7 @@ Public Class M65Tests
                         Next
                     End Sub
                 t.Start()
-                '保存のあとブックを開く Process.Start(ファイル) は Mono では失敗してメッセージが出る（ブックは書き終えている）ので、文言は問わない
+                '保存のあとブックは COM08_OpenFile（xdg-open）に渡る。メッセージの文言は問わない
                 WithMessages(f, Sub() Invoke(f, "SubF10Syori"), Sub(texts) WaitIdle(f))
             End Using
         End Using
