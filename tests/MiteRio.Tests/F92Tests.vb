@@ -98,4 +98,36 @@ Public Class F92Tests
         Assert.True(Directory.Exists(ShareDir(user)))
     End Sub
 
+    ''' <summary>連携中を検索して選んだ得意先に F10（メール再送）でアカウント通知メールを送り直すこと（メールの代替の .eml、SMTP_DIR、既定 /tmp/smtp-standin）</summary>
+    <Fact>
+    Public Sub F10_ResendsTheMailToTheSelectedLinkedCustomer()
+        Dim mailDir As String = If(Environment.GetEnvironmentVariable("SMTP_DIR"), "/tmp/smtp-standin")
+        Dim before As New HashSet(Of String)(If(Directory.Exists(mailDir), Directory.GetFiles(mailDir, "*.eml"), New String() {}))
+        Using f As New FRM_F92_001()
+            f.Show()
+            WaitIdle(f)
+            Ctl(Of Ctl_GcCdBox)(f, "txtTokskCd").Text = "ZF92"
+            Ctl(Of Ctl_ColorRadio)(f, "radRenkeiKbn_All").Checked = True
+            Ctl(Of Ctl_ColorRadio)(f, "radRiyoKbn_All").Checked = True
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(t) WaitIdle(f)))
+            Ctl(Of CheckBox)(f, "chkMail").Checked = False
+            WithMessages(f, Sub()
+                                Ctl(Of Button)(f, "btnAllRenkei").PerformClick()
+                                Invoke(f, "SubF5Syori")
+                            End Sub, Sub(t) WaitIdle(f), DialogResult.Yes)
+            '連携中を検索し直して一覧の得意先を選ぶ
+            Ctl(Of Ctl_ColorRadio)(f, "radRenkeiKbn_Sumi").Checked = True
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(t) WaitIdle(f)))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet
+            Assert.Equal(1, sh.RowCount)
+            sh.AddSelection(0, 0, 1, sh.ColumnCount)
+            Ctl(Of CheckBox)(f, "chkMail").Checked = True
+            Dim m As List(Of String) = WithMessages(f, Sub() Invoke(f, "SubF10Syori"), Sub(t) WaitIdle(f))
+            Assert.DoesNotContain(m, Function(t) t IsNot Nothing AndAlso t.Contains("選択されていません"))
+        End Using
+        Dim sent As String() = Directory.GetFiles(mailDir, "*.eml").Where(Function(p) Not before.Contains(p)).
+            Select(Function(p) File.ReadAllText(p)).Where(Function(t) t.Contains("zf92@localhost")).ToArray()
+        Assert.Single(sent)
+    End Sub
+
 End Class
