@@ -1460,7 +1460,7 @@ Public Class ReceiptDataAccess
             Next
             sql.AppendLine(" " & CStr(opTotal) & ", ")
             sql.AppendLine(" " & CStr(iLineCnt) & ", ")
-            sql.AppendLine(" '" & Replace(FK01.gstrPgID, "'", "''") & "', ")
+            sql.AppendLine(" '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")
             sql.AppendLine(" N'" & FK01.gstrTanmatuName & "', ")
             sql.AppendLine(" '" & PI_MntYmd & "', ")
             sql.AppendLine(" '" & PI_MntYmd & "', ")
@@ -1544,7 +1544,7 @@ Public Class ReceiptDataAccess
             Next
             SQL.AppendLine(" TOTAL_KIN = " & CStr(opTotal) & ", ")
             SQL.AppendLine(" LINE_CNT = " & CStr(iLineCnt) & ", ")
-            SQL.AppendLine(" MNT_PG_ID = '" & Replace(FK01.gstrPgID, "'", "''") & "', ")
+            SQL.AppendLine(" MNT_PG_ID = '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")
             SQL.AppendLine(" MNT_PC_NM = N'" & FK01.gstrTanmatuName & "', ")
             SQL.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
             SQL.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")
@@ -1910,7 +1910,7 @@ Public Class ReceiptDataAccess
 
             SQL.AppendLine(" NH.TOTAL_KIN, ")
             SQL.AppendLine(" NH.LINE_CNT, ")
-            SQL.AppendLine(" '" & Replace(FK01.gstrPgID, "'", "''") & "', ")
+            SQL.AppendLine(" '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")
             SQL.AppendLine(" '" & FK01.gstrTanmatuName & "', ")
             SQL.AppendLine(" '" & CInt(PI_LogKbn) & "', ")
             SQL.AppendLine(" NH.TRK_YMD, ")

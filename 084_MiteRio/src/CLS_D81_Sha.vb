@@ -1849,7 +1849,7 @@ Public Class CLS_D81_Sha
             wkSb.AppendLine(" " & TotalKin_NoSousai & ", ")
             wkSb.AppendLine(" " & LineCnt & ", ")
             'プログラムIDは実行中のプログラムのID
-            wkSb.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
+            wkSb.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             wkSb.AppendLine(" N'" & gstrTanmatuName & "', ")
             wkSb.AppendLine(" '" & PI_MntYmd & "', ")
             wkSb.AppendLine(" '" & PI_MntYmd & "', ")
@@ -1959,7 +1959,7 @@ Public Class CLS_D81_Sha
             wkSb.AppendLine(" LINE_CNT = " & LineCnt & ", ")
 
             'プログラムIDは実行中のプログラムのID
-            wkSb.AppendLine(" MNT_PG_ID = '" & Replace(gstrPgID, "'", "''") & "', ")
+            wkSb.AppendLine(" MNT_PG_ID = '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             wkSb.AppendLine(" MNT_PC_NM = N'" & gstrTanmatuName & "', ")
             wkSb.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
             wkSb.AppendLine(" CHG_YMD = '" & PI_MntYmd & "', ")
@@ -2428,7 +2428,7 @@ Public Class CLS_D81_Sha
             wkSb.AppendLine(" SH.TOTAL_KIN, ")
             wkSb.AppendLine(" SH.LINE_CNT, ")
             'プログラムIDは実行中のプログラムのID
-            wkSb.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
+            wkSb.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             wkSb.AppendLine(" '" & gstrTanmatuName & "', ")
             wkSb.AppendLine(" SH.TRK_YMD, ")
             wkSb.AppendLine(" '" & PI_MntYmd & "', ")

@@ -1352,7 +1352,7 @@ Public Class CLS_D01_Mit
             strSql.AppendLine(" " & CStr(wLineCnt) & ", ")
 
             '===== 20140306   ＴＢＬ制約対応 =====
-            strSql.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
+            strSql.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             strSql.AppendLine(" N'" & gstrTanmatuName & "', ")
 
 
@@ -1496,7 +1496,7 @@ Public Class CLS_D01_Mit
             strSql.AppendLine(" TOTAL_KIN = " & CStr(wTotalKin_Dec) & ", ")
             strSql.AppendLine(" LINE_CNT = " & CStr(wLineCnt) & ", ")
 
-            strSql.AppendLine(" MNT_PG_ID = '" & Replace(gstrPgID, "'", "''") & "', ")
+            strSql.AppendLine(" MNT_PG_ID = '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             strSql.AppendLine(" MNT_PC_NM = N'" & gstrTanmatuName & "', ")
 
             strSql.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
@@ -2038,7 +2038,7 @@ Public Class CLS_D01_Mit
             strSql.AppendLine(" MH.TOTAL_KIN, ")
             strSql.AppendLine(" MH.LINE_CNT, ")
 
-            strSql.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")                                   '===== 20140306   ＴＢＬ制約対応 =====
+            strSql.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")                                   '===== 20140306   ＴＢＬ制約対応 =====
             strSql.AppendLine(" '" & gstrTanmatuName & "', ")
 
             strSql.AppendLine(" '" & PI_LogKbn & "', ")

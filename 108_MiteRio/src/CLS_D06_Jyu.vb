@@ -2451,7 +2451,7 @@ Public Class CLS_D06_Jyu
             strSql.AppendLine(" " & decTotalKin & ", ")
             strSql.AppendLine(" " & intRowCount & ", ")
 
-            strSql.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
+            strSql.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             strSql.AppendLine(" N'" & gstrTanmatuName & "', ")
 
             strSql.AppendLine(" '" & PI_MntYmd & "', ")
@@ -2618,7 +2618,7 @@ Public Class CLS_D06_Jyu
             strSql.AppendLine(" TOTAL_KIN = " & decTotalKin & ", ")
             strSql.AppendLine(" LINE_CNT = " & intRowCount & ", ")
 
-            strSql.AppendLine(" MNT_PG_ID = '" & Replace(gstrPgID, "'", "''") & "', ")
+            strSql.AppendLine(" MNT_PG_ID = '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             strSql.AppendLine(" MNT_PC_NM = N'" & gstrTanmatuName & "', ")
 
             strSql.AppendLine(" MNT_YMD = '" & PI_MntYmd & "', ")
@@ -3393,7 +3393,7 @@ Public Class CLS_D06_Jyu
             strSql.AppendLine(" '" & PI_LogKbn & "', ")
             strSql.AppendLine(" JH.TOTAL_KIN, ")
             strSql.AppendLine(" JH.LINE_CNT, ")
-            strSql.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
+            strSql.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             strSql.AppendLine(" '" & gstrTanmatuName & "', ")
             strSql.AppendLine(" JH.TRK_YMD, ")
             strSql.AppendLine(" '" & PI_MntYmd & "', ")

@@ -642,7 +642,7 @@ Partial Public Class CLS_D11_Uri
             ' The flag is derived from the allocation rows now present. A slip whose allocations
             ' were all removed goes back to 0.
             MySql.AppendLine(" HAIFU_SUMI_FL = (CASE WHEN A.HAIFU_COUNT = 0 THEN 0 ELSE 1 END), ")
-            MySql.AppendLine(" MNT_PG_ID = '" & Replace(FK01.gstrPgID, "'", "''") & "', ")
+            MySql.AppendLine(" MNT_PG_ID = '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")
             MySql.AppendLine(" MNT_PC_NM = '" & Replace(FK01.gstrTanmatuName, "'", "''") & "', ")
             MySql.AppendLine(" MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
             MySql.AppendLine(" CHG_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")

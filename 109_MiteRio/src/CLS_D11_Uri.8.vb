@@ -465,7 +465,7 @@ Partial Public Class CLS_D11_Uri
             sbSql.AppendLine(" " & siLINE_CNT & ", ")
             ' MNT_PG_ID is the running program's ID. MNT_PC_NM takes the terminal name from
             ' FK01.
-            sbSql.AppendLine(" '" & Replace(FK01.gstrPgID, "'", "''") & "', ")
+            sbSql.AppendLine(" '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")
             sbSql.AppendLine(" N'" & Replace(FK01.gstrTanmatuName, "'", "''") & "', ")
             sbSql.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             sbSql.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")

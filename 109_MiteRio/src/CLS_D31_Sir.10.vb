@@ -375,7 +375,7 @@ Partial Public Class CLS_D31_Sir
             P_Sr.AppendLine(" SH.TOTAL_KIN, ")
             P_Sr.AppendLine(" SH.LINE_CNT, ")
             ' MNT_PG_ID is the running program's ID.
-            P_Sr.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")   'プログラムID
+            P_Sr.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")   'プログラムID
             P_Sr.AppendLine(" '" & Replace(gstrTanmatuName, "'", "''") & "', ") '端末名
             ' TRK_YMD is copied from the header, while MNT_YMD and CHG_YMD take PI_MntYmd.
             P_Sr.AppendLine(" SH.TRK_YMD, ")

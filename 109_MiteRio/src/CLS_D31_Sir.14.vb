@@ -637,7 +637,7 @@ Partial Public Class CLS_D31_Sir
             ' D34_HAIFU each time rather than toggled, so calling this repeatedly is harmless.
             sb.AppendLine(" HAIFU_SUMI_FL = (CASE WHEN A.HAIFU_COUNT = 0 THEN 0 ELSE 1 END), ")
             ' The program id is the running program's.
-            sb.AppendLine(" MNT_PG_ID = '" & Replace(gstrPgID, "'", "''") & "', ")
+            sb.AppendLine(" MNT_PG_ID = '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             sb.AppendLine(" MNT_PC_NM = '" & Replace(gstrTanmatuName, "'", "''") & "', ")
             sb.AppendLine(" MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
             ' MNT_YMD and CHG_YMD both receive the same PI_MntYmd value.

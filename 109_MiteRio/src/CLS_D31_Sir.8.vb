@@ -469,7 +469,7 @@ F_ENDS:
             Next
             strSql.AppendLine(" " & w_LineCnt & ", ")
             strSql.AppendLine(" " & w_TotKin & ", ")
-            strSql.AppendLine(" '" & Replace(gstrPgID, "'", "''") & "', ")
+            strSql.AppendLine(" '" & Com06.Com06_ForSql(gstrPgID) & "', ")
             strSql.AppendLine(" N'" & gstrTanmatuName & "', ")
             strSql.AppendLine(" '" & PI_MntYmd & "', ")
             strSql.AppendLine(" '" & PI_MntYmd & "', ")

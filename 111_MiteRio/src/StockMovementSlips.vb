@@ -1731,7 +1731,7 @@ Public Class StockMovementSlips
 
             WP_SB.AppendLine(" " & WP_BdTotalZeiOff & ", ")   'TOTAL_KIN
             WP_SB.AppendLine(" " & WP_BdCut & ", ")             'LINE_CNT
-            WP_SB.AppendLine(" '" & Replace(FK01.gstrPgID, "'", "''") & "', ")             'MNT_PG_ID
+            WP_SB.AppendLine(" '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")             'MNT_PG_ID
             WP_SB.AppendLine(" N'" & FK01.gstrTanmatuName & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
@@ -1829,7 +1829,7 @@ Public Class StockMovementSlips
             Next
             WP_SB.AppendLine(" TOTAL_KIN = " & WP_BdTotalZeiOff & ", ")
             WP_SB.AppendLine(" LINE_CNT = " & WP_BdCut & ", ")
-            WP_SB.AppendLine(" MNT_PG_ID = '" & Replace(FK01.gstrPgID, "'", "''") & "', ")         'MNT_PG_ID
+            WP_SB.AppendLine(" MNT_PG_ID = '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")         'MNT_PG_ID
             WP_SB.AppendLine(" MNT_PC_NM = N'" & FK01.gstrTanmatuName & "', ")
             WP_SB.AppendLine(" MNT_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
             WP_SB.AppendLine(" CHG_YMD = '" & Replace(PI_MntYmd, "'", "''") & "', ")
@@ -2327,7 +2327,7 @@ Public Class StockMovementSlips
             WP_SB.AppendLine(" '" & PI_LogKbn & "', ")                      'LOG_FL
             WP_SB.AppendLine(" NSH.TOTAL_KIN, ")
             WP_SB.AppendLine(" NSH.LINE_CNT, ")
-            WP_SB.AppendLine(" '" & Replace(FK01.gstrPgID, "'", "''") & "', ")             'MNT_PG_ID
+            WP_SB.AppendLine(" '" & Com06.Com06_ForSql(FK01.gstrPgID) & "', ")             'MNT_PG_ID
             WP_SB.AppendLine(" '" & FK01.gstrTanmatuName & "', ")
             WP_SB.AppendLine(" NSH.TRK_YMD, ")
             WP_SB.AppendLine(" '" & Replace(PI_MntYmd, "'", "''") & "', ")
