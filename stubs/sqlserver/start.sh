@@ -5,7 +5,7 @@
 # the cluster's default password auth) and starts the TDS stand-in tds_server.py in the
 # background on 127.0.0.1:${MSSQL_PORT:-1433}, creating the main database named in
 # setup/MainDB.udl (Initial Catalog) from db/, and one database for each folder db/<Name>/,
-# first (again when their db/ files have changed). Returns when the port answers.
+# first (again when their db/ files have changed, or always with MSSQL_FRESH=1). Returns when the port answers.
 # Usage: stubs/sqlserver/start.sh [port]      stop with stubs/sqlserver/stop.sh
 # Log: ${MSSQL_LOG:-/tmp/sqlserver-standin.log}; pid: /tmp/sqlserver-standin.pid
 set -e

@@ -517,7 +517,7 @@ def source_hash(name):
 
 
 def refresh_database(name):
-    """At start-up: a database made from older db/ files is made again from the current ones."""
+    """At start-up: a database made from older db/ files (or any, with MSSQL_FRESH set) is made again from the current ones."""
     pgname = name.lower()
     adm = pg_connect("postgres")
     try:
@@ -536,9 +536,9 @@ def refresh_database(name):
                 old = row[0] if row else None
         finally:
             conn.close()
-        if old == source_hash(name):
+        if old == source_hash(name) and not os.environ.get("MSSQL_FRESH"):
             return
-        log("db/ files changed: making %s again" % pgname)
+        log("making %s again from db/" % pgname)
         cur.execute('DROP DATABASE "%s" WITH (FORCE)' % pgname.replace('"', '""'))
     finally:
         adm.close()
