@@ -51,25 +51,6 @@ Public Class DL18Tests
         Next
     End Sub
 
-    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じる</summary>
-    Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
-        Dim msgs As New List(Of String)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
-                        Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                        msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-        End Using
-        Return msgs
-    End Function
-
     ''' <summary>画面を出して締切日 2026/11/30・請求先 ZTD18・正だけを入れる（前回締の請求先に限らず、事業所は問わない）</summary>
     Private Shared Function Open() As FRM_DL18_001
         Dim f As New FRM_DL18_001()
@@ -87,7 +68,7 @@ Public Class DL18Tests
     <Fact>
     Public Sub Search_ListsTheBillingCustomerWithItsBalances()
         Using f As FRM_DL18_001 = Open()
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
             Assert.Equal(1, sh.RowCount)
             Dim vals As List(Of String) = Enumerable.Range(0, 11).Select(Function(c) sh.Cells(0, c).Text.Trim).ToList()
@@ -99,11 +80,11 @@ Public Class DL18Tests
     <Fact>
     Public Sub SearchWithoutClosingDate_AndIssueWithNeitherCopy_AreRefused()
         Using f As FRM_DL18_001 = Open()
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             Ctl(Of CheckBox)(f, "chkInsatuOn_Sei").Checked = False
-            Assert.Contains("出力で「正」か「控」のどちらかをチェックONにしてください", Run(f, Sub() f.btnF10.PerformClick()))
+            Assert.Contains("出力で「正」か「控」のどちらかをチェックONにしてください", WithMessagesAndPreviews(f, Sub() f.btnF10.PerformClick()))
             Ctl(Of Ctl_GcColorDate)(f, "txtSimeDate").Text = ""
-            Assert.Contains("締切日を入力してください", Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Contains("締切日を入力してください", WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             Assert.False(f.btnF10.Enabled)
         End Using
         Dim ds As New DataSet
@@ -117,10 +98,10 @@ Public Class DL18Tests
         Dim started As Date = Date.Now
         Using f As FRM_DL18_001 = Open()
             Ctl(Of CheckBox)(f, "chkPreview").Checked = False
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
             Assert.Equal(1, sh.GetSelections().Length)     '検索のあと一覧の行は選ばれている
-            Dim m As List(Of String) = Run(f, Sub() f.btnF10.PerformClick())
+            Dim m As List(Of String) = WithMessagesAndPreviews(f, Sub() f.btnF10.PerformClick())
             Assert.True(m.Count = 0, String.Join("|", m))
         End Using
         Dim dir As New IO.DirectoryInfo(IO.Path.Combine(IO.Path.GetTempPath(), "VBReportPrinter", "MiteRioPrinter"))

@@ -64,25 +64,6 @@ Public Class DL46Tests
         Next
     End Sub
 
-    ''' <summary>PI_Action の間に開いたメッセージの文言を集めて閉じる</summary>
-    Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
-        Dim msgs As New List(Of String)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 Then Continue For
-                        Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                        msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-        End Using
-        Return msgs
-    End Function
-
     ''' <summary>画面を出して仕入先 ZT46S の未発行の発注を検索する</summary>
     Private Shared Function OpenAndSearch() As FRM_DL46_001
         Dim f As New FRM_DL46_001()
@@ -90,7 +71,7 @@ Public Class DL46Tests
         Application.DoEvents()
         Ctl(Of Control)(f, "txtSirskCd").Text = "ZT46S"
         Ctl(Of CheckBox)(f, "chkPreview").Checked = False
-        Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+        Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
         Return f
     End Function
 
@@ -101,7 +82,7 @@ Public Class DL46Tests
             Assert.Equal(1, sh.RowCount)
             sh.ClearSelection()
             sh.AddSelection(0, 0, 1, sh.ColumnCount)
-            Assert.Equal(New String() {"出力しました"}, Run(f, Sub() f.btnF11.PerformClick()).ToArray)
+            Assert.Equal(New String() {"出力しました"}, WithMessagesAndPreviews(f, Sub() f.btnF11.PerformClick()).ToArray)
         End Using
         Dim cells As List(Of String)
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "PURCHASE ORDER(ZT Trading_発注No" & C_HDATA_NO & ").xlsx")))
@@ -148,7 +129,7 @@ Public Class DL46Tests
             Assert.Equal(1, sh.RowCount)
             sh.ClearSelection()
             sh.AddSelection(0, 0, 1, sh.ColumnCount)
-            Assert.Equal(New String() {"出力しました"}, Run(f, Sub() f.btnF11.PerformClick()).ToArray)
+            Assert.Equal(New String() {"出力しました"}, WithMessagesAndPreviews(f, Sub() f.btnF11.PerformClick()).ToArray)
         End Using
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "PURCHASE ORDER(ZT Trading_発注No" & C_HDATA_NO & ").xlsx")))
             Assert.Contains("ZT Consignee", pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim))
@@ -162,7 +143,7 @@ Public Class DL46Tests
     Public Sub F11_WithNothingSelected_IsRefused()
         Using f As FRM_DL46_001 = OpenAndSearch()
             Ctl(Of FpSpread)(f, "spdBody").ActiveSheet.ClearSelection()
-            Assert.Contains("出力対象データが選択されていません　一覧から出力したいデータを選択してください", Run(f, Sub() f.btnF11.PerformClick()))
+            Assert.Contains("出力対象データが選択されていません　一覧から出力したいデータを選択してください", WithMessagesAndPreviews(f, Sub() f.btnF11.PerformClick()))
         End Using
         Assert.Empty(Directory.GetFiles(m_dir, "PURCHASE*"))
     End Sub

@@ -67,14 +67,20 @@ Public Class FormInputTests
             Ctl(Of Ctl_ColorRadio)(f, "radJyu").Checked = True
             Dim txt As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNoFr")
             Dim shown As Boolean = False
+            Dim boxes As New List(Of String)
             Using t As New Timer With {.Interval = 200}
                 AddHandler t.Tick,
                     Sub()
                         For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                             If TypeOf frm Is FRM_FK03_JYU AndAlso frm.Visible Then
                                 shown = True
                                 'キャンセル：参照画面は閉じずに隠れる
                                 Ctl(Of Button)(frm, "btnCancel").PerformClick()
+                            ElseIf fi IsNot Nothing AndAlso frm.Visible Then
+                                'ほかのメッセージボックス（エラーなど）は文言を残して閉じる：待ち続けずにテストを落とす
+                                boxes.Add(CStr(fi.GetValue(frm)))
+                                frm.BeginInvoke(New Action(AddressOf frm.Close))
                             End If
                         Next
                     End Sub
@@ -82,6 +88,7 @@ Public Class FormInputTests
                 '受注No（自）で F4：参照画面を開く
                 Invoke(f, "txtDenNo_KeyDown", txt, New KeyEventArgs(Keys.F4))
             End Using
+            Assert.Empty(boxes)
             Assert.True(shown)
             Assert.True(f.Enabled)
             Assert.True(WindowTakesInput(f))

@@ -55,40 +55,6 @@ Public Class LS31Tests
         Next
     End Sub
 
-    ''' <summary>
-    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ、保存先のダイアログは示されたファイル名
-    ''' （一時フォルダの帳票名）のまま「保存」する
-    ''' </summary>
-    Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
-        Dim msgs As New List(Of String)
-        Dim handled As New HashSet(Of Form)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
-                        handled.Add(frm)
-                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
-                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
-                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
-                            Continue For
-                        End If
-                        If TypeOf frm Is FRM_COM01_Preview Then
-                            msgs.Add("(preview)")
-                            CType(frm, FRM_COM01_Preview).ExcelOutDirect()
-                        Else
-                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
-                        End If
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-        End Using
-        Return msgs
-    End Function
-
     ''' <summary>画面を出して期間 2026/12 と支払先 ZTS31 を入れる</summary>
     Private Shared Function Open() As FRM_LS31_001
         Dim f As New FRM_LS31_001()
@@ -105,7 +71,7 @@ Public Class LS31Tests
     <Fact>
     Public Sub Search_F10_ListsTheLedgerAndPrintsIt()
         Using f As FRM_LS31_001 = Open()
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             Dim spd As FpSpread = Ctl(Of FpSpread)(f, "spdMain")
             Dim lines As New List(Of String)
             For Each sh As SheetView In spd.Sheets
@@ -116,7 +82,7 @@ Public Class LS31Tests
             Assert.Contains("Ｚ仕入: ||【繰越】|||||||||13,300||||0|", lines)           '前残＝期首残 10,000＋期間前の仕入 3,300
             Assert.Contains("Ｚ仕入: 993101|仕入110|Ｚ仕入品|||10|個|800.00|8,000||||8,800|||993101|", lines)
             Assert.Contains("Ｚ仕入: ||＊　Ｚ仕入計　＊||||||8,000|8,800|0|22,100|8,800|||0|", lines)     '残高 13,300＋8,800
-            Assert.Equal(New String() {"(preview)"}, Run(f, Sub() f.btnF10.PerformClick()).ToArray)
+            Assert.Equal(New String() {"(preview)"}, WithMessagesAndPreviews(f, Sub() f.btnF10.PerformClick()).ToArray)
         End Using
         Dim cells As List(Of String)
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "仕入先元帳.xlsx")))
@@ -133,9 +99,9 @@ Public Class LS31Tests
     <Fact>
     Public Sub F11_WritesTheListIntoABook()
         Using f As FRM_LS31_001 = Open()
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             '保存のあと開くブックは xdg-open に渡る
-            Assert.Empty(Run(f, Sub() f.btnF11.PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() f.btnF11.PerformClick()))
         End Using
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "仕入先元帳.xlsx")))
             Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
@@ -151,7 +117,7 @@ Public Class LS31Tests
     Public Sub Search_WithoutPeriod_IsRefused()
         Using f As FRM_LS31_001 = Open()
             Ctl(Of Ctl_GcColorDate)(f, "txtKikanFr").Text = ""
-            Assert.Equal(New String() {"期間を指定してください"}, Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
+            Assert.Equal(New String() {"期間を指定してください"}, WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
             Assert.False(f.btnF10.Enabled)
         End Using
     End Sub

@@ -51,40 +51,6 @@ Public Class LZ11Tests
         Next
     End Sub
 
-    ''' <summary>
-    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ、保存先のダイアログは示されたファイル名
-    ''' （一時フォルダの帳票名）のまま「保存」する
-    ''' </summary>
-    Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
-        Dim msgs As New List(Of String)
-        Dim handled As New HashSet(Of Form)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
-                        handled.Add(frm)
-                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
-                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
-                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
-                            Continue For
-                        End If
-                        If TypeOf frm Is FRM_COM01_Preview Then
-                            msgs.Add("(preview)")
-                            CType(frm, FRM_COM01_Preview).ExcelOutDirect()
-                        Else
-                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
-                        End If
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-        End Using
-        Return msgs
-    End Function
-
     ''' <summary>画面を出して期間 PI_Fr～2026/12/31・倉庫 ZTW11・商品 ZTH11 を入れる</summary>
     Private Shared Function Open(ByVal PI_Fr As String) As FRM_LZ11_001
         Dim f As New FRM_LZ11_001()
@@ -102,13 +68,13 @@ Public Class LZ11Tests
     <Fact>
     Public Sub Search_F10_ListsTheStockMovementAndPrintsIt()
         Using f As FRM_LZ11_001 = Open("20261201")
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             '事業所ごとのシート：繰越 10・仕入 6・売上 4（出庫の -4）・残高 12
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
             Dim rows As List(Of String) = Enumerable.Range(0, sh.RowCount).Select(Function(r) String.Join("|", Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(r, c).Text.Trim))).ToList()
             Assert.Equal("ZTH11|Ｚ在庫品||||||標準原価|数量|.00|10|0|6|0|4|0|0|0|12|0|0", rows(0))
             Assert.Equal("|サンプル商事 計|||||||||10|0|6|0|4|0|0|0|12|0|0", rows.Last)
-            Assert.Equal(New String() {"(preview)"}, Run(f, Sub() f.btnF10.PerformClick()).ToArray)
+            Assert.Equal(New String() {"(preview)"}, WithMessagesAndPreviews(f, Sub() f.btnF10.PerformClick()).ToArray)
         End Using
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "商品在庫一覧表.xlsx")))
             Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
@@ -123,9 +89,9 @@ Public Class LZ11Tests
     <Fact>
     Public Sub F11_WritesTheListIntoABook()
         Using f As FRM_LZ11_001 = Open("20261201")
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             '保存のあと開くブックは xdg-open に渡る（ここでは何も答えない）
-            Assert.Empty(Run(f, Sub() f.btnF11.PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() f.btnF11.PerformClick()))
         End Using
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "在庫一覧表.xlsx")))
             Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
@@ -139,7 +105,7 @@ Public Class LZ11Tests
     <Fact>
     Public Sub Search_BeforeTheStockStartDate_IsRefused()
         Using f As FRM_LZ11_001 = Open("20260301")
-            Assert.Equal(New String() {"在庫開始日：2026/04/01 移行の日付を指定してください"}, Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
+            Assert.Equal(New String() {"在庫開始日：2026/04/01 移行の日付を指定してください"}, WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
             Assert.False(f.btnF10.Enabled)
         End Using
     End Sub

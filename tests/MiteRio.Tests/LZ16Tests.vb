@@ -63,40 +63,6 @@ Public Class LZ16Tests
         Next
     End Sub
 
-    ''' <summary>
-    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ、保存先のダイアログは示されたファイル名
-    ''' （一時フォルダの帳票名）のまま「保存」する
-    ''' </summary>
-    Private Shared Function Run(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
-        Dim msgs As New List(Of String)
-        Dim handled As New HashSet(Of Form)
-        Using t As New Timer With {.Interval = 200}
-            AddHandler t.Tick,
-                Sub()
-                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
-                        handled.Add(frm)
-                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
-                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
-                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
-                            Continue For
-                        End If
-                        If TypeOf frm Is FRM_COM01_Preview Then
-                            msgs.Add("(preview)")
-                            CType(frm, FRM_COM01_Preview).ExcelOutDirect()
-                        Else
-                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
-                        End If
-                        frm.BeginInvoke(New Action(AddressOf frm.Close))
-                    Next
-                End Sub
-            t.Start()
-            PI_Action()
-        End Using
-        Return msgs
-    End Function
-
     ''' <summary>画面を出して倉庫 1 ZTW16・商品 ZTH16 を入れる</summary>
     Private Shared Function Open() As FRM_LZ16_001
         Dim f As New FRM_LZ16_001()
@@ -112,13 +78,13 @@ Public Class LZ16Tests
     <Fact>
     Public Sub Search_F10_ListsTheProjectedStockAndPrintsIt()
         Using f As FRM_LZ16_001 = Open()
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             '倉庫ごとのシート：実在庫 10・発注残 8－3・受注残 6－2・予定 11・適正 15・過不足 -4
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
             Dim rows As List(Of String) = Enumerable.Range(0, sh.RowCount).Select(Function(r) String.Join("|", Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(r, c).Text.Trim))).ToList()
             Assert.Equal("ZTH16|Ｚ在庫品|10|5|4|11|15|-4|", rows(0))
             Assert.Equal("|Ｚ倉庫 計|10|5|4|11|15|-4|", rows(1))
-            Assert.Equal(New String() {"(preview)"}, Run(f, Sub() f.btnF10.PerformClick()).ToArray)
+            Assert.Equal(New String() {"(preview)"}, WithMessagesAndPreviews(f, Sub() f.btnF10.PerformClick()).ToArray)
         End Using
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "予定在庫一覧表.xlsx")))
             Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
@@ -131,9 +97,9 @@ Public Class LZ16Tests
     <Fact>
     Public Sub F11_WritesTheListIntoABook()
         Using f As FRM_LZ16_001 = Open()
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             '保存のあと開くブックは xdg-open に渡る
-            Assert.Empty(Run(f, Sub() f.btnF11.PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() f.btnF11.PerformClick()))
         End Using
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "予定在庫一覧表.xlsx")))
             Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
@@ -147,7 +113,7 @@ Public Class LZ16Tests
     Public Sub Search_WithTheThirdWarehouseButNotTheSecond_IsRefused()
         Using f As FRM_LZ16_001 = Open()
             Ctl(Of Control)(f, "txtSoukoCd3").Text = "ZTW16"
-            Assert.Equal(New String() {"倉庫3を指定する場合は倉庫2を指定してください"}, Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
+            Assert.Equal(New String() {"倉庫3を指定する場合は倉庫2を指定してください"}, WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()).ToArray)
             Assert.False(f.btnF10.Enabled)
         End Using
     End Sub

@@ -178,6 +178,40 @@ Public MustInherit Class ProgramTestBase
     End Function
 
     ''' <summary>
+    ''' PI_Action の間に開いたメッセージの文言を集めて閉じ、プレビューは Excel に書き出して閉じ（文言の代わりに「(preview)」）、
+    ''' 保存先のダイアログは示されたファイル名（一時フォルダの帳票名）のまま「保存」する
+    ''' </summary>
+    Protected Shared Function WithMessagesAndPreviews(ByVal PI_Form As Form, ByVal PI_Action As Action) As List(Of String)
+        Dim msgs As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If frm Is PI_Form OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse handled.Contains(frm) Then Continue For
+                        handled.Add(frm)
+                        Dim save As Button = frm.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = "Save")
+                        If save IsNot Nothing AndAlso frm.GetType().FullName.StartsWith("System.Windows.Forms.CommonDialog") Then
+                            frm.BeginInvoke(New Action(AddressOf save.PerformClick))
+                            Continue For
+                        End If
+                        If TypeOf frm Is FRM_COM01_Preview Then
+                            msgs.Add("(preview)")
+                            CType(frm, FRM_COM01_Preview).ExcelOutDirect()
+                        Else
+                            Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
+                        End If
+                        frm.BeginInvoke(New Action(AddressOf frm.Close))
+                    Next
+                End Sub
+            t.Start()
+            PI_Action()
+        End Using
+        Return msgs
+    End Function
+
+    ''' <summary>
     ''' スリップ画面がマスタを待たずに開いたあと（KickMstExe_NoWait が画面をロックして bgwKick_NoWait を始めたところ）と同じにして、
     ''' 開いたプログラム PI_PgId がこの端末の C14_ACTIVE_PG に窓を登録した状態で待ちを走らせ、画面が使えるようになるまでの
     ''' メッセージボックスの文言を返す（10 秒で打ち切り）
