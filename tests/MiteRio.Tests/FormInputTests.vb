@@ -88,7 +88,7 @@ Public Class FormInputTests
                 '受注No（自）で F4：参照画面を開く
                 Invoke(f, "txtDenNo_KeyDown", txt, New KeyEventArgs(Keys.F4))
             End Using
-            Assert.Empty(boxes)
+            Assert.True(boxes.Count = 0, String.Join(" | ", boxes))
             Assert.True(shown)
             Assert.True(f.Enabled)
             Assert.True(WindowTakesInput(f))
