@@ -461,10 +461,10 @@ ExitProc:
                 '----------------------------------
                 .Cell("**明細_品名１", 0, WV_CY).Value = CStr(PI_dr("HIN_NM1"))
 
-                '金額
+                '金額（消費税行の税額は IKKATUZEI）
                 '----------------------------------
-                If CDec(PI_dr("KIN")) <> 0 Then
-                    .Cell("**明細_金額", 0, WV_CY).Value = Com06.ToCurrency(PI_dr("KIN").ToString)
+                If CDec(PI_dr("IKKATUZEI")) <> 0 Then
+                    .Cell("**明細_金額", 0, WV_CY).Value = Com06.ToCurrency(CDec(PI_dr("IKKATUZEI")))
                 End If
             End With
 
