@@ -9,8 +9,9 @@ Imports Xunit
 ''' 115 請求書（DL18）：締切日で請求先を検索（F1）すると、前月残高・入金・繰越・売上・今回残高が一覧に並ぶこと。
 ''' 締切日の無い検索と、正・控のどちらも選ばない発行（F10）は断ること。発行（F10）は選んだ請求先の請求書（正）を既定のプリンタ
 ''' （プリンタの代わり stubs/printer の MiteRioPrinter、印刷した面は一時フォルダの VBReportPrinter に PNG で出る）に印刷し、請求先を発行済みにすること。
+''' 明細は売上行・入金行の金額を円（小数なし）で、消費税行は伝票の消費税（IKKATUZEI）を金額に出すこと。
 ''' 画面は Main と同じく New FRM_DL18_001 で作って表示する（表示が要る：xvfb-run）。
-''' 会社 0001 に月末締の請求先 ZTD18（回収方法 0001）と 10 月末締（売上）・11 月末締（売上・入金）の請求累積を作り、後で消す。
+''' 会社 0001 に月末締の請求先 ZTD18（回収方法 0001）と 10 月末締（売上）・11 月末締（売上・入金）の請求累積、11 月の売上伝票（商品行と消費税行）・入金伝票を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
 Public Class DL18Tests
@@ -29,6 +30,14 @@ Public Class DL18Tests
             "20261199", "ZTD18", "ZTD18", "610", "6", 1, 991802, -30000D, 0D, 0D)
         Ins("R12_SEIQ", "SEIQ_YMD,SEQSK_CD,TOKSK_CD,DENKU_CD,DEN_BNR_CD,KEIJO_FL,DATA_NO,ZEIOFF,IKKATUZEI,ZEI",
             "20261099", "ZTD18", "ZTD18", "510", "5", 1, 991803, 20000D, 2000D, 0D)
+        Ins("D11_URI_HD", "DATA_NO,DEN_NO,DEN_YMD,TOKSK_CD,SEQSK_CD,TOKSK_NM1,TOKSK_NM2,SIME_YMD,KEIJO_FL,TAX_PROC_FL",
+            991801, 991801, "20261120", "ZTD18", "ZTD18", "Ｚ請求先", "", "20261199", 1, 1)
+        Ins("D12_URI_BD", "DATA_NO,MEI_SEQ,LINE_NO,DENKU_CD,HIN_NM1,KIN,ZEIOFF,IKKATUZEI,KAZEI_CD,ZEIRIT",
+            991801, 1, 1, "510", "Ｚ商品", 120000D, 120000D, 0D, "A2", 10D)
+        Ins("D12_URI_BD", "DATA_NO,MEI_SEQ,LINE_NO,DENKU_CD,HIN_NM1,KIN,ZEIOFF,IKKATUZEI,KAZEI_CD,ZEIRIT",
+            991801, 2, 99, "961", "消費税", 0D, 0D, 12000D, "A2", 10D)
+        Ins("D71_NYUKN_HD", "DATA_NO,DEN_NO,DEN_YMD,TOKSK_CD,SEQSK_CD,SIME_YMD", 991802, 991802, "20261125", "ZTD18", "ZTD18", "20261199")
+        Ins("D72_NYUKN_BD", "DATA_NO,MEI_SEQ,LINE_NO,DENKU_CD,KIN", 991802, 1, 1, "610", 30000D)
     End Sub
 
     Private Shared Sub Ins(ByVal PI_Tbl As String, ByVal PI_Cols As String, ByVal ParamArray PI_Vals() As Object)
@@ -42,7 +51,12 @@ Public Class DL18Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
-        For Each s As String In New String() {"DELETE FROM R12_SEIQ WHERE KAISYA_CD = @kai AND SEQSK_CD = 'ZTD18'",
+        For Each s As String In New String() {"DELETE FROM D12_URI_BD WHERE KAISYA_CD = @kai AND DATA_NO = 991801",
+                                              "DELETE FROM D11_URI_HD WHERE KAISYA_CD = @kai AND DATA_NO = 991801",
+                                              "DELETE FROM D72_NYUKN_BD WHERE KAISYA_CD = @kai AND DATA_NO = 991802",
+                                              "DELETE FROM D71_NYUKN_HD WHERE KAISYA_CD = @kai AND DATA_NO = 991802",
+                                              "DELETE FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL18' AND UNYO_KEY = 'INJI_NYK_MEI'",
+                                              "DELETE FROM R12_SEIQ WHERE KAISYA_CD = @kai AND SEQSK_CD = 'ZTD18'",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'",
                                               "DELETE FROM WDL18_SEIQ WHERE KAISYA_CD = @kai AND TANID = 'ZT18'",
                                               "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
@@ -115,6 +129,7 @@ Public Class DL18Tests
     Public Sub F10_PrintsTheInvoiceOfTheSelectedCustomerAndMarksItIssued()
         FK01.gstrXlsDirNm = IO.Path.GetDirectoryName(GetType(DL18Tests).Assembly.Location)
         Dim started As Date = Date.Now
+        Ins("C15_UNYO", "PG_ID,TAN_CD,UNYO_KEY,KEY_NM,UNYO_VAL", "DL18", "", "INJI_NYK_MEI", "INJI_NYK_MEI", "1")     '入金明細を印字する
         Using f As FRM_DL18_001 = Open()
             Ctl(Of CheckBox)(f, "chkPreview").Checked = False
             Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
@@ -122,6 +137,16 @@ Public Class DL18Tests
             Assert.Equal(1, sh.GetSelections().Length)     '検索のあと一覧の行は選ばれている
             Dim m As List(Of String) = Run(f, Sub() f.btnF10.PerformClick())
             Assert.True(m.Count = 0, String.Join("|", m))
+            '印刷した帳票の明細：売上行と入金行は金額、消費税行は伝票の消費税（IKKATUZEI）を円で
+            Dim xlsx As String = IO.Path.Combine(m_dir, "請求書.xlsx")
+            f.GetType().GetProperty("XlsxReport1", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(f).Report.SaveAs(xlsx, 0)
+            Using pkg As New OfficeOpenXml.ExcelPackage(New IO.FileInfo(xlsx))
+                Dim rows = pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).GroupBy(Function(c) c.Start.Row).
+                           Select(Function(g) g.Select(Function(c) CStr(c.Value).Trim).ToList()).ToList()
+                Assert.Contains(rows, Function(r) r.Contains("Ｚ商品") AndAlso r.Contains("120,000"))
+                Assert.Contains(rows, Function(r) r.Contains("消費税") AndAlso r.Contains("12,000"))
+                Assert.Contains(rows, Function(r) r.Contains("入金610") AndAlso r.Contains("30,000"))
+            End Using
         End Using
         Dim dir As New IO.DirectoryInfo(IO.Path.Combine(IO.Path.GetTempPath(), "VBReportPrinter", "MiteRioPrinter"))
         Assert.True(dir.Exists AndAlso dir.GetFiles("請求書*.png").Any(Function(fi) fi.LastWriteTime >= started.AddSeconds(-1)), "no page printed")
