@@ -570,6 +570,7 @@ namespace MiteRio
             foreach (Label lbl in new Label[] { lblF5, lblF7, lblF8, lblF9, lblF10, lblF11 })
                 lbl.Visible = false;
             lblFrmTitle.Text = "入出庫更新履歴照会";
+            AutoScaleDimensions = new SizeF(7F, 13F);
             AutoScaleMode = AutoScaleMode.Font;
             ClientSize = new Size(1171, 593);
             Name = "FRM_DR41_001";

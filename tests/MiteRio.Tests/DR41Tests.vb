@@ -87,6 +87,12 @@ Public Class DR41Tests
             Application.DoEvents()
             '今の伝票は最後の履歴と同じなので、履歴 2 件の最後（修正後）を表示
             Assert.Equal("2", Ctl(Of Label)(f, "lblRirekiCnt").Text)
+            '件数は枠の中に描かれる（枠がフォントの行より低いと何も描かれない）
+            Dim cnt As Label = Ctl(Of Label)(f, "lblRirekiCnt")
+            Using bmp As New Bitmap(cnt.Width, cnt.Height)
+                cnt.DrawToBitmap(bmp, New Rectangle(Point.Empty, cnt.Size))
+                Assert.True(Enumerable.Range(0, bmp.Width).Any(Function(x) Enumerable.Range(0, bmp.Height).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3F)))
+            End Using
             'この画面のキーは 取消（F6）と 終了（F12）だけ
             Assert.Equal({"btnF6", "btnF12"}, {f.btnF5, f.btnF6, f.btnF7, f.btnF8, f.btnF9, f.btnF10, f.btnF11, f.btnF12}.Where(Function(b) b.Visible).Select(Function(b) b.Name).ToArray())
             Assert.Equal("2", Ctl(Of Label)(f, "lblRirekiPos").Text)
