@@ -52,8 +52,8 @@ Public Class D11Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "売上テスト商品"))))
     End Sub
 
-    ''' <summary>画面で新規の売上伝票（商品 5 個 × 1,000 円）を入れて F5：出たメッセージ</summary>
-    Private Function SaveNewSale() As List(Of String)
+    ''' <summary>画面で新規の売上伝票（商品 PI_Sur 個 × 1,000 円、伝区 PI_Denku：空なら初めの 510 のまま）を入れて F5：出たメッセージ</summary>
+    Private Function SaveNewSale(Optional ByVal PI_Sur As Decimal = 5D, Optional ByVal PI_Denku As String = "") As List(Of String)
         Using f As New FRM_D11_001()
             f.Show()
             Application.DoEvents()
@@ -67,9 +67,18 @@ Public Class D11Tests
             tan.Text = "9999"
             tan.Modified = True
             Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            If PI_Denku <> "" Then
+                '1明細目の伝区（項目3）：一覧から選ぶ
+                Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+                Invoke(f, "ShowEditor", info.Fld(3).Dan, info.Fld(3).Retu, False, False)
+                Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)(f, "cboEditor_Denku")
+                cbo.SelectedItem = cbo.Items.Cast(Of GrapeCity.Win.Editors.ListItem).First(Function(i) CStr(i.Tag) = PI_Denku)
+                cbo.Modified = True
+                Invoke(f, "CellUpdateFromEditor", New Object() {Nothing})
+            End If
             '1明細目：商品コード（項目4）・売上数量（項目16）・売上単価（項目24）
             EnterCell(f, 4, C_HIN)
-            EnterCell(f, 16, 5D)
+            EnterCell(f, 16, PI_Sur)
             EnterCell(f, 24, 1000D)
             Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
@@ -95,6 +104,23 @@ Public Class D11Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
         Assert.Contains("伝票No[" & rows(0)("DEN_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>返品（伝区 511）は数量・金額が負で入り、請求（R12_SEIQ）を減らす：税抜の売上 5,000 に返品 2,000 で請求 3,000</summary>
+    <Fact>
+    Public Sub F5_Return_LowersTheBilling()
+        AddMasters()
+        SaveNewSale()
+        '伝区 511 の数量のエディタは負に限られ（売上数量の符号 -1）、打った 2 は -2 になる
+        SaveNewSale(-2D, "511")
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT B.KIN FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd AND B.DENKU_CD = '511'", ds, "D12",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Assert.Equal(-2000D, CDec(ds.Tables("D12").Rows(0)("KIN")))
+        FK01.gcnnMain.ExecuteAdapter("SELECT SUM(ZEIOFF) AS KIN FROM R12_SEIQ WHERE KAISYA_CD = @kai AND SEQSK_CD = @cd", ds, "R12",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Assert.Equal(3000D, CDec(ds.Tables("R12").Rows(0)("KIN")))
     End Sub
 
     <Fact>
