@@ -52,8 +52,8 @@ Public Class D31Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "仕入テスト商品"))))
     End Sub
 
-    ''' <summary>画面で新規の仕入伝票（商品 10 個 × 500 円）を入れて F5：出たメッセージ</summary>
-    Private Function SaveNewPurchase() As List(Of String)
+    ''' <summary>画面で新規の仕入伝票（商品 PI_Sur 個 × 500 円、伝区 PI_Denku：空なら初めの 110 のまま）を入れて F5：出たメッセージ</summary>
+    Private Function SaveNewPurchase(Optional ByVal PI_Sur As Decimal = 10D, Optional ByVal PI_Denku As String = "") As List(Of String)
         Using f As New FRM_D31_001()
             f.Show()
             Application.DoEvents()
@@ -70,10 +70,18 @@ Public Class D31Tests
             '1件目の明細（2段）：商品コード（上段3列）、数量（下段10列）、単価（下段13列）。入力後の処理は明細エディタと同じもの
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spd1").ActiveSheet
             Assert.Equal("仕入110", sh.Cells(0, 2).Text.Trim)   '伝区（初期値 110）
+            If PI_Denku <> "" Then
+                '伝区（上段2列）を一覧から選ぶ
+                Invoke(f, "ShowEditor", 0, 2, False, False)
+                Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)(f, "cboEditor_Denku")
+                cbo.SelectedItem = cbo.Items.Cast(Of GrapeCity.Win.Editors.ListItem).First(Function(i) CStr(i.Tag) = PI_Denku)
+                cbo.Modified = True
+                Invoke(f, "CellUpdateFromEditor", New Object() {Nothing})
+            End If
             sh.Cells(0, 3).Value = C_HIN
             Assert.Equal(0, FK02.FK02_Search_Hin(C_HIN, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0))
             Invoke(f, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True)
-            sh.Cells(1, 10).Value = 10D
+            sh.Cells(1, 10).Value = PI_Sur
             Invoke(f, "SpdInput_On_Sur", 0, True)
             sh.Cells(1, 13).Value = 500D
             Invoke(f, "SpdInput_On_Tanka", 0, True)
@@ -102,6 +110,24 @@ Public Class D31Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal("Q2", rows(0)("KAZEI_CD").ToString.Trim)
         Assert.Contains("伝票No[" & CStr(rows(0)("DEN_NO")) & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>仕入返品（伝区 111）は数量・金額が負で入り、買掛（R21_SIRSHA）を減らす：税抜の仕入 5,000 に返品 2,000 で 3,000</summary>
+    <Fact>
+    Public Sub F5_Return_LowersThePayable()
+        AddMasters()
+        SaveNewPurchase()
+        '伝区 111 の数量のエディタは負に限られ（仕入数量の符号 -1）、打った 4 は -4 になる
+        Dim msgs As List(Of String) = SaveNewPurchase(-4D, "111")
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT B.SUR, B.KIN FROM D31_SIR_HD H INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd AND B.DENKU_CD = '111'", ds, "D32",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Assert.True(ds.Tables("D32").Rows.Count = 1, String.Join(" / ", msgs))
+        Assert.Equal({-4D, -2000D}, {CDec(ds.Tables("D32").Rows(0)("SUR")), CDec(ds.Tables("D32").Rows(0)("KIN"))})
+        FK01.gcnnMain.ExecuteAdapter("SELECT SUM(ZEIOFF) AS KIN FROM R21_SIRSHA WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", ds, "R21",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Assert.Equal(3000D, CDec(ds.Tables("R21").Rows(0)("KIN")))
     End Sub
 
     <Fact>
