@@ -126,12 +126,17 @@ Public Class FRM_COM01_001
     '*　note
     '* 　As on Windows, the window takes input as Enabled says. Mono's own toggle leaves the
     '* 　window of a form it runs (Application.Run, ShowDialog) as it was when Load returned.
+    '* 　As on Windows, the keys come back to the form when it is enabled again: under Mono a
+    '* 　window shown meanwhile (処理中画面) takes the focus and does not give it back on closing.
     '**********************************************************************************
     Protected Overrides Sub OnEnabledChanged(e As EventArgs)
         MyBase.OnEnabledChanged(e)
         Dim wkXplatUI As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
         If wkXplatUI IsNot Nothing AndAlso Me.IsHandleCreated Then
             wkXplatUI.GetMethod("EnableWindow", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, New Object() {Me.Handle, Me.Enabled})
+            If Me.Enabled AndAlso Me.ActiveControl IsNot Nothing AndAlso Not Application.OpenForms.Cast(Of Form).Any(Function(f) f.ContainsFocus) Then
+                Me.ActiveControl.Focus()
+            End If
         End If
     End Sub
 

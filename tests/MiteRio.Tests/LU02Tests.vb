@@ -63,6 +63,23 @@ Public Class LU02Tests
         End Using
     End Sub
 
+    ''' <summary>F1 で集計した後もキーは画面に届く（処理中画面が閉じても入力は画面に戻り、F11 エクセルが使える）</summary>
+    <Fact>
+    Public Sub F1Key_ScreenKeepsKeyboardForF11()
+        Using f As New FRM_LU02_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcCdBox)(f, "txtSeqskCd").Focus()
+            Assert.True(f.ContainsFocus)
+
+            Invoke(f, "OnKeyDown", New KeyEventArgs(Keys.F1))
+            Application.DoEvents()
+            Assert.True(Ctl(Of FpSpread)(f, "spdMain").ActiveSheet.RowCount > 0)
+            Assert.True(Ctl(Of Button)(f, "btnF11").Enabled)
+            Assert.True(f.ContainsFocus)
+        End Using
+    End Sub
+
     ''' <summary>保存した条件の行（C15_UNYO、LU02）の数</summary>
     Private Shared Function SavedRows() As Integer
         Dim ds As New DataSet
