@@ -127,4 +127,17 @@ Public Class C15Tests
         End Using
         Assert.Equal(before, Rows(s_unyoSql))
     End Sub
+
+    ''' <summary>FAQ のリンクは、共通 ini の [FAQ] URL にバージョン No とユーザー ID を付けた URL を xdg-open に渡す</summary>
+    <Fact>
+    Public Sub FaqLink_OpensTheUrlBuiltFromTheIniAndTheFields()
+        FK01.gstrMyIniFullPath = IO.Path.Combine(m_dir, "FkHanbai.ini")
+        Assert.Equal(0, Com05.Com05_IniSet(FK01.gstrMyIniFullPath, "FAQ", "URL", "https://faq.example.jp/miterio"))
+        Using f As OperationSettingsForm = Open()
+            Ctl(Of Control)(f, "txtFAQ_VerNo").Text = "3.2"
+            Ctl(Of Control)(f, "txtFAQ_UserId").Text = "Z U&1"
+            Assert.Equal({"https://faq.example.jp/miterio?ver=3.2&id=Z%20U%261"},
+                         Opened(Sub() Invoke(f, "lblFAQ_Url_LinkClicked", Nothing, New LinkLabelLinkClickedEventArgs(Nothing))))
+        End Using
+    End Sub
 End Class

@@ -160,4 +160,23 @@ Public Class M29Tests
             Assert.Equal({"担当一", "Ｚ部"}, {ws.Cells(r, Array.IndexOf(hdr, "担当者名") + 1).Text, ws.Cells(r, Array.IndexOf(hdr, "部課") + 1).Text})
         End Using
     End Sub
+
+    ''' <summary>
+    ''' 海外文書を使うとき（運用設定 GAIKOKU_RIYO）担当者の一覧に出る画像フォルダのボタンは、サイン画像を置くフォルダ（FK01.gstrImgDirNm）を
+    ''' xdg-open に渡す
+    ''' </summary>
+    <Fact>
+    Public Sub ImageFolderButton_OpensTheImageFolder()
+        Dim saved As Object() = {FK01.gstrImgDirNm, FK01.gunyGAIKOKU_RIYO}
+        FK01.gstrImgDirNm = IO.Path.Combine(m_dir, "Image")
+        FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari
+        Try
+            Using f As StaffMasterForm = Open()
+                Assert.Equal({FK01.gstrImgDirNm}, Opened(Sub() Ctl(Of Button)(f, "btnOpenImgDir").PerformClick()))
+            End Using
+        Finally
+            FK01.gstrImgDirNm = CStr(saved(0))
+            FK01.gunyGAIKOKU_RIYO = CInt(saved(1))
+        End Try
+    End Sub
 End Class

@@ -92,4 +92,29 @@ Public Class M32Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' URL とメールを入れて登録した得意先を呼び出すと、URL のボタンはその URL を、メールのボタンは mailto: を付けたアドレスを xdg-open に渡す
+    ''' </summary>
+    <Fact>
+    Public Sub UrlAndMailButtons_OpenTheStoredUrlAndAddress()
+        Using f As New CustomerEntryForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtCd").Text = "Z139U"
+            Invoke(f, "txtCd_Validated", Nothing, EventArgs.Empty)
+            Ctl(Of Control)(f, "txtNm1").Text = "テスト得意先"
+            Ctl(Of Control)(f, "txtRm").Text = "テスト"
+            Ctl(Of Control)(f, "txtEigTntCd").Text = "9999"
+            Ctl(Of Control)(f, "txtKaisyuCd1").Text = "0001"
+            Ctl(Of Control)(f, "txtUrl").Text = "https://z139.example.jp/shop"
+            Ctl(Of Control)(f, "txtMail").Text = "order@z139.example.jp"
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(texts) WaitIdle(f)))
+            '登録した得意先を呼び出す
+            Ctl(Of Control)(f, "txtCd").Text = "Z139U"
+            Invoke(f, "txtCd_Validated", Nothing, EventArgs.Empty)
+            Assert.Equal("修正", Ctl(Of Label)(f, "lblMode").Text)
+            Assert.Equal({"https://z139.example.jp/shop"}, Opened(Sub() Ctl(Of Button)(f, "btnUrl").PerformClick()))
+            Assert.Equal({"mailto:order@z139.example.jp"}, Opened(Sub() Ctl(Of Button)(f, "btnMail").PerformClick()))
+        End Using
+    End Sub
 End Class

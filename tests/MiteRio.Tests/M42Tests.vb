@@ -164,4 +164,18 @@ Public Class M42Tests
         End Using
     End Sub
 
+    ''' <summary>コードを入れて呼び出した仕入先の URL のボタンはその URL を、メールのボタンは mailto: を付けたアドレスを xdg-open に渡す</summary>
+    <Fact>
+    Public Sub UrlAndMailButtons_OpenTheStoredUrlAndAddress()
+        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_YMD1, KAISYU_CD1, SIYO_KBN, MAIL, URL, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, 'ZQ144', 'ZQ144 商事', 'ZQ144RM', 'ZQ144', 99, '0001', 1, @mail, @url, 0, '9999', @d, @d)",
+                             0, New SqlParameter("@d", Now), New SqlParameter("@kai", C_KAI), New SqlParameter("@mail", "buy@zq144.example.jp"), New SqlParameter("@url", "https://zq144.example.jp/"))
+        Using f As New FRM_M42_001()
+            f.Show()
+            Application.DoEvents()
+            EnterCode(f, "ZQ144")
+            Assert.Equal("修正", Ctl(Of Control)(f, "lblMode").Text)
+            Assert.Equal({"https://zq144.example.jp/"}, Opened(Sub() Ctl(Of Button)(f, "btnUrl").PerformClick()))
+            Assert.Equal({"mailto:buy@zq144.example.jp"}, Opened(Sub() Ctl(Of Button)(f, "btnMail").PerformClick()))
+        End Using
+    End Sub
 End Class

@@ -19,14 +19,34 @@ Public MustInherit Class ProgramTestBase
     Protected ReadOnly m_dir As String
     Private ReadOnly m_saved As Object()
 
-    ''' <summary>書いたファイルを開く xdg-open（Com08.COM08_OpenFile）はテストでは何も開かない：PATH の先頭に何もしない xdg-open を置く</summary>
+    ''' <summary>
+    ''' 書いたファイル・URL・フォルダを開く xdg-open（Com08.COM08_OpenFile）はテストでは何も開かない：PATH の先頭に、渡されたものを
+    ''' 同じフォルダの opened_&lt;呼んだプロセスの ID&gt;.txt に1行書き足すだけの xdg-open を置く（読むのは Opened）
+    ''' </summary>
     Shared Sub New()
         Dim bin As String = Path.Combine(Path.GetTempPath(), "MiteRioTests_bin")
         Directory.CreateDirectory(bin)
-        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "exit 0" & vbLf)
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" >> ""${0%/*}/opened_$PPID.txt""" & vbLf & "exit 0" & vbLf)
         Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
         Environment.SetEnvironmentVariable("PATH", bin & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
     End Sub
+
+    ''' <summary>
+    ''' PI_Action を実行し、その間に xdg-open（Com08.COM08_OpenFile）へ渡されたものを1回1行で返す
+    ''' （xdg-open は待たずに走るので、PI_Count 行になるまで 5 秒まで待つ）
+    ''' </summary>
+    Protected Shared Function Opened(ByVal PI_Action As Action, Optional ByVal PI_Count As Integer = 1) As String()
+        Dim log As String = Path.Combine(Path.GetTempPath(), "MiteRioTests_bin", "opened_" & Process.GetCurrentProcess().Id & ".txt")
+        File.Delete(log)
+        PI_Action()
+        Dim lines As String() = {}
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do While lines.Length < PI_Count AndAlso sw.Elapsed.TotalSeconds < 5
+            Threading.Thread.Sleep(50)
+            If File.Exists(log) Then lines = File.ReadAllLines(log)
+        Loop
+        Return lines
+    End Function
 
     ''' <param name="PI_PgId">FK01.gstrPgID（ini は一時フォルダの FkHb_&lt;PI_PgId&gt;.ini）</param>
     ''' <param name="PI_KaiCd">FK01.gstrKaiCd</param>
