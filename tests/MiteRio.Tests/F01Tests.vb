@@ -140,4 +140,31 @@ Public Class F01Tests
                          Enumerable.Range(1, ws.Dimension.End.Column).Select(Function(c) ws.Cells(1, c).Text.Trim).ToArray)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' クリップボードから読み込む：エクセルからコピーしたタブ区切りの行を、確かめて（はい）カンマ区切りの設定ならカンマに替えて
+    ''' 一時フォルダの「納入先….txt」に書き、読込先に入れる。取込（F5）はそれを納入先に書く
+    ''' </summary>
+    <Fact>
+    Public Sub ReadClip_WritesTheCopiedRowsAndF5ImportsThem()
+        Clipboard.SetText("ZTN01" & vbTab & "Ｚ納入先１" & vbTab & "Ｚ納１" & vbTab & "ZTF01" & vbCrLf & "ZTN02" & vbTab & "Ｚ納入先２" & vbTab & "Ｚ納２" & vbTab & "ZTF01")
+        Using f As New FRM_F01_001()
+            f.Show()
+            Application.DoEvents()
+            Dim cbo As Ctl_GcColorCombo = Ctl(Of Ctl_GcColorCombo)(f, "cboMaster")
+            cbo.SelectedIndex = Enumerable.Range(0, cbo.Items.Count).Single(Function(i) cbo.Items(i).Text.StartsWith("納入先"))
+            Ctl(Of RadioButton)(f, "radMoji_UTF8").Checked = True
+            Ctl(Of RadioButton)(f, "radKugiri_Comma").Checked = True
+            Ctl(Of CheckBox)(f, "chkKoumokuId").Checked = False
+            Ctl(Of RadioButton)(f, "radFrom_Clip").Checked = True
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Ctl(Of Button)(f, "btnReadClip").PerformClick(), Sub(texts) Application.DoEvents(), DialogResult.Yes)
+            Assert.Contains("コピーしたら「はい」をクリックしてください", String.Join("|", msgs))
+            Dim file As String = Ctl(Of Control)(f, "txtFilePath").Text
+            Assert.Equal(Path.Combine(m_dir, cbo.SelectedItem.Text & ".txt"), file.Replace("\", "/"))
+            Assert.Equal("ZTN01,Ｚ納入先１,Ｚ納１,ZTF01" & vbCrLf & "ZTN02,Ｚ納入先２,Ｚ納２,ZTF01", IO.File.ReadAllText(file, Encoding.UTF8))
+            msgs = WithMessages(f, Sub() f.btnF5.PerformClick(), Sub(texts) Application.DoEvents())
+            Assert.Contains("追加データ数 = 2件", String.Join("|", msgs))
+        End Using
+        Assert.Equal(2, Nounyu().Rows.Count)
+    End Sub
 End Class
