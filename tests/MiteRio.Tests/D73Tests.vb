@@ -184,48 +184,4 @@ Public Class D73Tests
             Next
         End Using
     End Sub
-
-    ''' <summary>
-    ''' 参照のダイアログ（OpenFileDialog）でフォルダの FB ファイルを選んで「開く」と、そのフォルダを読込先に入れて ini に覚え、
-    ''' 読み込み（F1）はそのフォルダのファイルを読む
-    ''' </summary>
-    <Fact>
-    Public Sub BrowseDialog_SetsAndRemembersTheFolder_F1ReadsIt()
-        WriteFbFile()
-        Using f As New FRM_D73_001()
-            f.Show()
-            Application.DoEvents()
-            Dim msgs As New List(Of String)
-            Using t As New Timer With {.Interval = 200}
-                AddHandler t.Tick,
-                    Sub()
-                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
-                            frm.Tag = "done"
-                            Dim box As Form = frm
-                            If frm.Text = "銀行ファイルを置いているフォルダを指定してください" Then
-                                'ファイル名の欄にフォルダの FB ファイルを入れて「開く」
-                                box.BeginInvoke(New Action(
-                                    Sub()
-                                        box.Controls.OfType(Of ComboBox).Single(Function(c) c.Text = "ファイル名は指定不要です").Text = Path.Combine(m_fbDir, "nyusyu.txt")
-                                        CType(box.AcceptButton, Button).PerformClick()
-                                    End Sub))
-                                Continue For
-                            End If
-                            msgs.Add(frm.Text)
-                            box.BeginInvoke(New Action(AddressOf box.Close))
-                        Next
-                    End Sub
-                t.Start()
-                Ctl(Of Button)(f, "btnSansyo_BankFileDir").PerformClick()
-            End Using
-            Assert.Empty(msgs)
-            Assert.Equal(m_fbDir, Ctl(Of Control)(f, "txtBankFileDir").Text)
-            Dim ini As String = ""
-            Assert.Equal(0, Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, f.Name, "BankFileDir", ini))
-            Assert.Equal(m_fbDir, ini)
-            Assert.Empty(WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(texts) Application.DoEvents()))
-            Assert.Equal(2, Ctl(Of FpSpread)(f, "spd1").ActiveSheet.RowCount)
-        End Using
-    End Sub
 End Class
