@@ -10,7 +10,7 @@ Imports Xunit
 ''' <summary>
 ''' 117 海外文書(発注)（DL46）：未発行の海外発注を検索（F1）し、エクセル（F11）でひな形 FkHb_ListFmtDL46_海外文書(発注).xlsx から
 ''' 発注ごとのブック「PURCHASE ORDER(仕入先_発注No).xlsx」を作り、海外発行フラグ（D21_HTU_HD.DENHA_GAI_FL）を立てること。
-''' 詳細設定で入れた直送先は運用設定（C15_UNYO）に残り、直送先の無い発注に印字されること。何も選ばないエクセルは断ること。画面は New FRM_DL46_001 で作って表示する（表示が要る：xvfb-run）。
+''' 詳細設定で入れた直送先は運用設定（C15_UNYO）に残り、直送先の無い発注に印字されること。何も選ばないエクセルは断ること。発注入力からの即伝（起動引数 発注即伝 と発注データNo）は画面を出さずにその発注のブックを作り、発行済にして閉じること。画面は New FRM_DL46_001 で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に海外の仕入先 ZT46S と 2 明細の発注 994601 を作り、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -165,6 +165,35 @@ Public Class DL46Tests
             Assert.Contains("出力対象データが選択されていません　一覧から出力したいデータを選択してください", Run(f, Sub() f.btnF11.PerformClick()))
         End Using
         Assert.Empty(Directory.GetFiles(m_dir, "PURCHASE*"))
+    End Sub
+
+    <Fact>
+    Public Sub ImmediateIssue_StartedWithAnOrderNo_WritesThatOrdersBookAndClosesItself()
+        Dim saved As String() = FK01.gstrAddParam
+        Dim f As New FRM_DL46_001()
+        Try
+            '発注入力からの即伝：追加の起動引数は呼出元の窓ハンドル・「発注即伝」・発注データNo。画面は出さずに検索・エクセル（F11）をして閉じる
+            FK01.gstrAddParam = New String() {"FkHb_DL46.exe", "0", "発注即伝", CStr(C_HDATA_NO)}
+            Assert.Empty(Run(f, Sub()
+                                    f.Show()
+                                    Application.DoEvents()
+                                End Sub))
+            Assert.True(f.IsDisposed OrElse Not f.Visible)
+        Finally
+            FK01.gstrAddParam = saved
+            f.Dispose()
+        End Try
+        Dim book As String = Path.Combine(m_dir, "PURCHASE ORDER(ZT Trading_発注No" & C_HDATA_NO & ").xlsx")
+        Assert.True(File.Exists(book), "no book written")
+        Using pkg As New ExcelPackage(New FileInfo(book))
+            Dim cells As List(Of String) = pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Text).Trim).ToList()
+            Assert.Contains("PO " & C_HDATA_NO, cells)
+            Assert.Contains("Widget B", cells)
+            Assert.Contains("73", cells)                   '合計金額
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT DENHA_GAI_FL FROM D21_HTU_HD WHERE KAISYA_CD = @kai AND HDATA_NO = " & C_HDATA_NO, ds, "T", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("DENHA_GAI_FL")))
     End Sub
 
 End Class
