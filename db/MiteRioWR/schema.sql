@@ -43,7 +43,7 @@ CREATE TABLE App_WR11_CHOBO (
     CHOBO_ID nvarchar(50) NULL DEFAULT '',
     T_KBN nvarchar(50) NULL DEFAULT '',
     KEIYAKU_ID nvarchar(50) NULL DEFAULT '',
-    DATA_NO int NULL DEFAULT 0,
+    DATA_NO nvarchar(50) NULL DEFAULT '',
     PG_ID nvarchar(50) NULL DEFAULT '',
     PG_NM nvarchar(400) NULL DEFAULT '',
     KOKAI_KBN nvarchar(50) NULL DEFAULT '',
