@@ -175,4 +175,53 @@ Public Class DL18Tests
         Assert.StartsWith("2026/11/30,20261130ZTD18,ZTD18,Ｚ請求先 ,120000.0000,12000.0000,132000.0000,", lines(1))
     End Sub
 
+    ''' <summary>
+    ''' F7 は WebReport と連携した請求先（WR_USER_NAME が WebReport のユーザー ZTWR18）の請求書（正）を PDF にして、電子帳簿 Index（App_WR11_CHOBO）に
+    ''' 行を足し、ファイル共有の代替（stubs/azurefiles、起動しておく。保存先 AZF_DIR、既定 /tmp/azurefiles-standin）の tk\ZTWR18 に上げて、請求先を発行済みにする。
+    ''' PDF は LibreOffice で作る（libreoffice-calc-nogui）。WebReport のユーザーと帳簿とファイルは後で消す。
+    ''' </summary>
+    <Fact>
+    Public Sub F7_UploadsTheInvoicePdfOfTheLinkedCustomerToWebReport()
+        Const C_USER As String = "ZTWR18"
+        FK01.gstrXlsDirNm = IO.Path.GetDirectoryName(GetType(DL18Tests).Assembly.Location)
+        Dim port As String = Environment.GetEnvironmentVariable("MSSQL_PORT")     'WebReport の DB も SQL Server の代替
+        If Not String.IsNullOrEmpty(port) AndAlso Not FK01.gunyWR_SERVER_NAME.Contains(",") Then FK01.gunyWR_SERVER_NAME &= "," & port
+        Dim errMsg As String = ""
+        Assert.Equal(0, MDL_FK30_WebReport.ConnectToWebReportDB(errMsg))
+        Assert.Equal(0, MDL_FK30_WebReport.GetWRKeiyakuInfo(errMsg))
+        Dim store As String = IO.Path.Combine(If(Environment.GetEnvironmentVariable("AZF_DIR"), "/tmp/azurefiles-standin"), FK01.gunyWR_KEIYAKU_ID, "tk", C_USER)
+        Dim wr As Com01 = MDL_FK30_WebReport.gcnnWReport
+        Dim usr As New SqlParameter("@user", C_USER)
+        Try
+            Assert.Equal(0, CInt(wr.RunSql("INSERT INTO ApplicationWRUsers (ID, USERNAME, USERROLE, KEIYAKU_ID, TOKSK_SIYO_KBN, TOKSK_MAIL_FL) VALUES (@user, @user, '0', @kei, '1', 'False')",
+                                           0, usr, New SqlParameter("@kei", FK01.gunyWR_KEIYAKU_ID))))
+            FK01.gcnnMain.RunSql("UPDATE M32_TOKSK SET WR_USER_NAME = @user WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'", 0,
+                                 New SqlParameter("@user", C_USER), New SqlParameter("@kai", C_KAI))
+            Using f As FRM_DL18_001 = Open()
+                Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+                Assert.True(f.btnF7.Enabled, "F7 is off: WebReport option " & FK01.gunyWEB_REPORT_OPTION)
+                Assert.Equal(New String() {"電子帳簿「請求書（正）」をアップロードしました"}, Run(f, Sub() f.btnF7.PerformClick()).ToArray)
+            End Using
+            Dim ds As New DataSet
+            Assert.Equal(0, MDL_FK30_WebReport.ConnectToWebReportDB(errMsg))
+            MDL_FK30_WebReport.gcnnWReport.ExecuteAdapter("SELECT CHOBO_ID, UP_FILE_NM, DW_FILE_NM, DATA_NO, PG_ID, T_CD FROM App_WR11_CHOBO WHERE USER_NAME = @user", ds, "c", New SqlParameter("@user", C_USER))
+            Assert.Equal(1, ds.Tables("c").Rows.Count)
+            Dim row As DataRow = ds.Tables("c").Rows(0)
+            Assert.Equal("S20261130", row("DATA_NO").ToString.Trim)
+            Assert.Equal("DL18", row("PG_ID").ToString.Trim)
+            Assert.StartsWith("ZTD18__請求書__20261130__", row("DW_FILE_NM").ToString.Trim)
+            Dim pdf As Byte() = IO.File.ReadAllBytes(IO.Path.Combine(store, row("UP_FILE_NM").ToString.Trim))
+            Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(pdf, 0, 4))
+            ds = New DataSet
+            FK01.gcnnMain.ExecuteAdapter("SELECT SEIQ_FL FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'", ds, "T", New SqlParameter("@kai", C_KAI))
+            Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("SEIQ_FL")))
+        Finally
+            If MDL_FK30_WebReport.ConnectToWebReportDB(errMsg) = 0 Then
+                MDL_FK30_WebReport.gcnnWReport.RunSql("DELETE FROM App_WR11_CHOBO WHERE USER_NAME = @user", 0, New SqlParameter("@user", C_USER))
+                MDL_FK30_WebReport.gcnnWReport.RunSql("DELETE FROM ApplicationWRUsers WHERE USERNAME = @user", 0, New SqlParameter("@user", C_USER))
+            End If
+            If IO.Directory.Exists(store) Then IO.Directory.Delete(store, True)
+        End Try
+    End Sub
+
 End Class
