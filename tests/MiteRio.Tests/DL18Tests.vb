@@ -141,7 +141,7 @@ Public Class DL18Tests
         Dim csv As String = IO.Path.Combine(m_dir, "seiq.csv")
         Dim msgs As New List(Of String)
         Using f As FRM_DL18_001 = Open()
-            Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
             'CSV 出力設定は既定のフォーマットのまま出力して閉じ、保存ダイアログにはファイル名を入れて保存、メッセージは文言を取って閉じる
             Using t As New Timer With {.Interval = 100}
                 AddHandler t.Tick,
@@ -204,9 +204,9 @@ Public Class DL18Tests
             FK01.gcnnMain.RunSql("UPDATE M32_TOKSK SET WR_USER_NAME = @user WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTD18'", 0,
                                  New SqlParameter("@user", C_USER), New SqlParameter("@kai", C_KAI))
             Using f As FRM_DL18_001 = Open()
-                Assert.Empty(Run(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+                Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
                 Assert.True(f.btnF7.Enabled, "F7 is off: WebReport option " & FK01.gunyWEB_REPORT_OPTION)
-                Assert.Equal(New String() {"電子帳簿「請求書（正）」をアップロードしました"}, Run(f, Sub() f.btnF7.PerformClick()).ToArray)
+                Assert.Equal(New String() {"電子帳簿「請求書（正）」をアップロードしました"}, WithMessagesAndPreviews(f, Sub() f.btnF7.PerformClick()).ToArray)
             End Using
             Dim ds As New DataSet
             Assert.Equal(0, MDL_FK30_WebReport.ConnectToWebReportDB(errMsg))

@@ -155,7 +155,7 @@ Public Class DL46Tests
         Try
             '発注入力からの即伝：追加の起動引数は呼出元の窓ハンドル・「発注即伝」・発注データNo。画面は出さずに検索・エクセル（F11）をして閉じる
             FK01.gstrAddParam = New String() {"FkHb_DL46.exe", "0", "発注即伝", CStr(C_HDATA_NO)}
-            Assert.Empty(Run(f, Sub()
+            Assert.Empty(WithMessagesAndPreviews(f, Sub()
                                     f.Show()
                                     Application.DoEvents()
                                 End Sub))
