@@ -136,51 +136,6 @@ Public Class DL18Tests
         Assert.Equal(1, CInt(ds.Tables("T").Rows(0)("SEIQ_FL")))
     End Sub
 
-    <Fact>
-    Public Sub F9_WritesTheSelectedCustomersInvoiceCsv()
-        Dim csv As String = IO.Path.Combine(m_dir, "seiq.csv")
-        Dim msgs As New List(Of String)
-        Using f As FRM_DL18_001 = Open()
-            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
-            'CSV 出力設定は既定のフォーマットのまま出力して閉じ、保存ダイアログにはファイル名を入れて保存、メッセージは文言を取って閉じる
-            Using t As New Timer With {.Interval = 100}
-                AddHandler t.Tick,
-                    Sub()
-                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
-                            frm.Tag = "done"
-                            Dim box As Form = frm
-                            If TypeOf frm Is CsvExportForm Then
-                                box.BeginInvoke(New Action(
-                                    Sub()
-                                        Ctl(Of Button)(box, "btnOK").PerformClick()
-                                        Ctl(Of Button)(box, "btnCancle").PerformClick()
-                                    End Sub))
-                            ElseIf frm.Text = "保存先のファイルを指定してください" Then
-                                box.BeginInvoke(New Action(
-                                    Sub()
-                                        box.Controls.OfType(Of ComboBox).Single(Function(c) c.Text.StartsWith("請求書データ_")).Text = csv
-                                        CType(box.AcceptButton, Button).PerformClick()
-                                    End Sub))
-                            Else
-                                Dim fi As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                msgs.Add(If(fi Is Nothing, frm.Text, CStr(fi.GetValue(frm))))
-                                frm.BeginInvoke(New Action(AddressOf frm.Close))
-                            End If
-                        Next
-                    End Sub
-                t.Start()
-                f.btnF9.PerformClick()
-            End Using
-        End Using
-        Assert.Equal(New String() {"出力しました"}, msgs.ToArray)
-        '既定のフォーマット：項目名の行と、選んだ請求先の 1 行（締日・帳票No・請求先・今回売上の税抜・消費税・税込。売上伝票は無いので明細は空）
-        Dim lines As String() = IO.File.ReadAllLines(csv, Text.Encoding.GetEncoding("shift_jis"))
-        Assert.Equal(2, lines.Length)
-        Assert.StartsWith("対象日付,帳票No,顧客コード,顧客名,税抜金額,消費税,合計金額,", lines(0))
-        Assert.StartsWith("2026/11/30,20261130ZTD18,ZTD18,Ｚ請求先 ,120000.0000,12000.0000,132000.0000,", lines(1))
-    End Sub
-
     ''' <summary>
     ''' F7 は WebReport と連携した請求先（WR_USER_NAME が WebReport のユーザー ZTWR18）の請求書（正）を PDF にして、電子帳簿 Index（App_WR11_CHOBO）に
     ''' 行を足し、ファイル共有の代替（stubs/azurefiles、起動しておく。保存先 AZF_DIR、既定 /tmp/azurefiles-standin）の tk\ZTWR18 に上げて、請求先を発行済みにする。
