@@ -179,10 +179,12 @@ Partial Public Class FRM_DR21_001
                     m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
                 End If
             End If
-            ' The data number in the third start-up argument is required. OrElse skips reading
-            ' index 2 when fewer than three arguments were passed.
+            ' Without a data number in the third start-up argument (started from the menu) the
+            ' screen waits for an order number. OrElse skips reading index 2 when fewer than
+            ' three arguments were passed.
             If FK01.gstrAddParam.Length < 3 OrElse IsNumeric(FK01.gstrAddParam(2)) = False Then
-                strErrShoriNaiyo = "システムエラーです。" & vbCrLf & "起動引数（データNo）を指定せずにこの画面を呼出されました。"
+                SubModeKeyInp()
+                bFormLoadKanryou = True
                 Exit Sub
             End If
             SubModeQuickDsp(CInt(FK01.gstrAddParam(2)))

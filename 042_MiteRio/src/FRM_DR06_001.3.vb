@@ -131,8 +131,9 @@ Partial Public Class FRM_DR06_001
                 FK01_WriteOpeLog("表示", "受注No: " & txtJyuNo.Text & ", 得意先コード: " & lblTokskCd.Text)
                 bFormInitialized = True
             Else
-                ' 呼び出し元から起動されていない場合は、初期表示でエラー
-                PL_ErrMsg = "システムエラーです。" & vbCrLf & "起動引数（データNo）を指定せずにこの画面を呼出されました。"
+                ' データNoなし（メニューから）は、受注Noの入力から
+                SubModeKeyInp()
+                bFormInitialized = True
             End If
 
         Catch ex As Exception

@@ -27,7 +27,7 @@ Friend Module MDL_Main
             IsGetMutex = False
 
             'アプリケーション名の取得と二重起動のチェック
-            MutexName = Replace(My.Application.Info.DirectoryPath & My.Application.Info.AssemblyName & ".exe", "\", "")
+            MutexName = Replace(Application.ExecutablePath, "\", "")
             ' Backslashes are stripped since mutex names allow one only as a Global\ or Local\
             ' prefix.
             m_mutex = New Threading.Mutex(False, MutexName)
@@ -44,7 +44,7 @@ Friend Module MDL_Main
             Application.EnableVisualStyles()
             Application.SetCompatibleTextRenderingDefault(False)
 
-            FK01.gstrPgID = C_PG_ID
+            FK01.gstrPgID = Replace(IO.Path.GetFileNameWithoutExtension(Application.ExecutablePath), "FkHb_", "")   'DR11 from the menu, D11S as the slips start it (FkHb_D11S.exe)
 
             'ＦＫ初期処理
             If FK01.FK01_Initialize(True, MsgID) <> 0 Then

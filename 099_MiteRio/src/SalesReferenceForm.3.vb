@@ -123,12 +123,13 @@ Partial Public Class SalesReferenceForm
                         m_Yobidasimoto_Handle = CInt(FK01.gstrAddParam(1))
                     End If
                 End If
-                ' Parameter 2, the data number, is required. OrElse keeps index 2 from being read
-                ' when fewer than three parameters were passed.
+                ' Without parameter 2, the data number (started from the menu), the screen waits
+                ' for a slip number. OrElse keeps index 2 from being read when fewer than three
+                ' parameters were passed.
                 If FK01.gstrAddParam.Length < 3 OrElse _
                    Not IsNumeric(FK01.gstrAddParam(2)) Then
-                    strErrMsg = "システムエラーです。" & vbCrLf & _
-                                "起動引数（データNo）を指定せずにこの画面を呼出されました。"
+                    SubModeKeyInp()
+                    bStartSuccess = True
                     Exit Try
                 Else
                     ' IsNumeric also accepts values too large for Integer. CInt then throws

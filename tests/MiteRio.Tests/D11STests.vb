@@ -7,6 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' 099 売上参照（D11S）：起動引数のデータNoの売上伝票をヘッダ・明細・合計で出し、メモ ボタンがその伝票のメモを出すこと。
 ''' 売上データが消されて削除の履歴（DR11_URI_HD_LOG）だけが残る伝票は、履歴の内容と削除の表示を出すこと。どちらにも無いデータNoは断ること。取消（F6）して別の伝票Noを入れると、その伝票の更新履歴を最新の版で出し、|< で最初の版に移ること。
+''' メニューの売上履歴（FkHb_DR11、データNo なし）から開くと伝票No の入力を待ち、入れた伝票の更新履歴を同じく出すこと。
 ''' 画面は Main と同じく起動引数（呼出し元・データNo）を入れて New SalesReferenceForm で作って表示する（表示が要る：xvfb-run）。
 ''' 会社 0001 に得意先 ZD11S と売上（データNo 990111、2明細）、削除の履歴（データNo 990112）を入れ、後で消す。
 ''' </summary>
@@ -126,6 +127,25 @@ Public Class D11STests
                 Assert.Equal({"1", "11,000"}, {Ctl(Of Label)(f, "lblRirekiPos").Text, Ctl(Of Label)(f, "lblGokeiKin").Text.Trim})
                 Assert.DoesNotContain("ZH11B", GridTexts(f))
             End Sub).Where(Function(m) Not String.IsNullOrEmpty(m)))
+    End Sub
+
+    <Fact>
+    Public Sub FromTheMenu_DenNoEnter_ShowsTheHistory_FirstButtonShowsTheFirstVersion()
+        '990113：12/1 に 1 明細で登録（11,000）、12/2 に 2 明細に修正（16,500）
+        AddSlip("DR11_URI_HD_LOG", "DR12_URI_BD_LOG", 990113, ", LOG_FL", ", 1", "2026-12-01 10:00:00", 1)
+        AddSlip("DR11_URI_HD_LOG", "DR12_URI_BD_LOG", 990113, ", LOG_FL", ", 3", "2026-12-02 10:00:00", 2, False)
+        AddSlip("D11_URI_HD", "D12_URI_BD", 990113, "", "", "2026-12-02 10:00:00", 2, False)
+        FK01.gstrAddParam = New String() {""}      'メニュー（売上履歴、FkHb_DR11）からの起動：データNo なし
+        Using f As New SalesReferenceForm()
+            Assert.Empty(WithMessages(f, Sub() f.Show(), Sub(texts) Application.DoEvents()).Where(Function(m) Not String.IsNullOrEmpty(m)))
+            Dim den As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNo")
+            den.Text = "990113"
+            den.Modified = True
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "txtDenNo_KeyDown", den, New KeyEventArgs(Keys.Enter)), Sub(t) Application.DoEvents()).Where(Function(m) Not String.IsNullOrEmpty(m)))
+            Assert.Equal({"2", "2", "16,500"}, {Ctl(Of Label)(f, "lblRirekiCnt").Text, Ctl(Of Label)(f, "lblRirekiPos").Text, Ctl(Of Label)(f, "lblGokeiKin").Text.Trim})
+            Ctl(Of Button)(f, "btnMoveFirst").PerformClick()
+            Assert.Equal({"1", "11,000"}, {Ctl(Of Label)(f, "lblRirekiPos").Text, Ctl(Of Label)(f, "lblGokeiKin").Text.Trim})
+        End Using
     End Sub
 
     <Fact>

@@ -7,6 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' 042 受注参照（DR06）：呼出し元と同じくデータNo を起動引数にして開くと、その受注（ヘッダと明細）をすぐ出し、
 ''' 履歴表示では変更前のログと今の受注を版として出して前の版へ移れること。メモ・Ship Via・船名のボタンはその受注の文を出すこと。無いデータNo なら断ること。
+''' メニューから（データNo なし）開くと受注No の入力を待ち、入れた受注の履歴を出して最初の版へ移れること。
 ''' 画面は Main と同じく起動引数を入れて New FRM_DR06_001 で作って表示する（表示が要る：xvfb-run）。受注の検索画面は開かない。
 ''' 会社 0001 に受注（データNo・受注No 990642）とその変更前のログを作り、後で消す。
 ''' </summary>
@@ -46,17 +47,22 @@ Public Class DR06Tests
         Return (From r In Enumerable.Range(0, sh.RowCount) From c In Enumerable.Range(0, sh.ColumnCount) Select sh.Cells(r, c).Text.Trim).ToList()
     End Function
 
-    <Fact>
-    Public Sub QuickDisplay_ShowsTheOrderAndHistoryStepsToTheEarlierVersion()
+    ''' <summary>受注 990642（Ｚ件名新・6,000）とその変更前のログ（Ｚ件名旧・4,000）</summary>
+    Private Shared Sub AddOrderWithLog()
         Const C_HD As String = "(KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, DEN_YMD, KENMEI, TUKA_CD, TAN_CD, CNTER, INPMAN, TRK_YMD, MNT_YMD"
         Const C_BD As String = "(KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, CNTER"
         For Each sql As String In New String() {
-                "INSERT INTO D06_JYU_HD " & C_HD & ") VALUES (@kai, 990642, '990642', 'ZT42', '20261210', 'Ｚ件名新', 'JPY', '9999', 1, '9999', '2026-12-10 09:00:00', '2026-12-11 09:00:00')",
+                "INSERT INTO D06_JYU_HD " & C_HD & ") VALUES (@kai, 990642, '   990642', 'ZT42', '20261210', 'Ｚ件名新', 'JPY', '9999', 1, '9999', '2026-12-10 09:00:00', '2026-12-11 09:00:00')",
                 "INSERT INTO D07_JYU_BD " & C_BD & ") VALUES (@kai, 990642, 1, 1, 'ZT42H', 'Ｚ受注品', 12, 500, 6000, 1)",
-                "INSERT INTO DR06_JYU_HD_LOG " & C_HD & ", LOG_FL) VALUES (@kai, 990642, '990642', 'ZT42', '20261210', 'Ｚ件名旧', 'JPY', '9999', 0, '9999', '2026-12-10 09:00:00', '2026-12-10 09:00:00', 1)",
+                "INSERT INTO DR06_JYU_HD_LOG " & C_HD & ", LOG_FL) VALUES (@kai, 990642, '   990642', 'ZT42', '20261210', 'Ｚ件名旧', 'JPY', '9999', 0, '9999', '2026-12-10 09:00:00', '2026-12-10 09:00:00', 1)",
                 "INSERT INTO DR07_JYU_BD_LOG " & C_BD & ", MNT_YMD) VALUES (@kai, 990642, 1, 1, 'ZT42H', 'Ｚ受注品', 8, 500, 4000, 0, '2026-12-10 09:00:00')"}
             Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI)))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub QuickDisplay_ShowsTheOrderAndHistoryStepsToTheEarlierVersion()
+        AddOrderWithLog()
         Dim msgs As List(Of String) = Open(990642,
             Sub(f)
                 Assert.Equal("990642", Ctl(Of Control)(f, "txtJyuNo").Text.Trim)
@@ -73,6 +79,23 @@ Public Class DR06Tests
                 Assert.DoesNotContain("6,000", Cells(f))
             End Sub)
         Assert.Empty(msgs)
+    End Sub
+
+    <Fact>
+    Public Sub FromTheMenu_JyuNoEnter_ShowsTheHistory_FirstButtonShowsTheFirstVersion()
+        AddOrderWithLog()
+        FK01.gstrAddParam = New String() {""}      'メニューからの起動：データNo なし
+        Using f As New FRM_DR06_001()
+            Assert.Empty(WithMessages(f, Sub() f.Show(), Sub(texts) Application.DoEvents()).Where(Function(m) Not String.IsNullOrEmpty(m)))
+            Dim no As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtJyuNo")
+            no.Text = "990642"
+            no.Modified = True
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "txtJyuNo_KeyDown", no, New KeyEventArgs(Keys.Enter)), Sub(texts) Application.DoEvents()).Where(Function(m) Not String.IsNullOrEmpty(m)))
+            Assert.Equal({"2", "2", "Ｚ件名新"}, {Ctl(Of Label)(f, "lblRirekiCnt").Text.Trim, Ctl(Of Label)(f, "lblRirekiPos").Text.Trim, Ctl(Of Label)(f, "lblKenmei").Text.Trim})
+            Ctl(Of Button)(f, "btnMoveFirst").PerformClick()
+            Assert.Equal({"1", "Ｚ件名旧"}, {Ctl(Of Label)(f, "lblRirekiPos").Text.Trim, Ctl(Of Label)(f, "lblKenmei").Text.Trim})
+            Assert.Contains("4,000", Cells(f))
+        End Using
     End Sub
 
     <Fact>
