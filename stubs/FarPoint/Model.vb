@@ -52,7 +52,10 @@ Namespace FarPoint.Win.Spread.Model
         End Sub
 
         Public Sub AddSelection(row As Integer, column As Integer, rowCount As Integer, columnCount As Integer) Implements ISheetSelectionModel.AddSelection
-            Ranges.Add(New CellRange(row, column, rowCount, columnCount))
+            ' A range added over earlier ranges takes their place, so each cell is held once.
+            Dim added As New CellRange(row, column, rowCount, columnCount)
+            Ranges.RemoveAll(Function(x) added.Contains(x.Row, x.Column) AndAlso added.Contains(x.Row + x.RowCount - 1, x.Column + x.ColumnCount - 1))
+            Ranges.Add(added)
             If Changed IsNot Nothing Then Changed()
         End Sub
 
