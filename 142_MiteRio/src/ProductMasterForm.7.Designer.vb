@@ -1991,6 +1991,7 @@ Partial Class ProductMasterForm
         Me.txtCd.Location = New System.Drawing.Point(90, 8)
         Me.txtCd.Size = New System.Drawing.Size(150, 21)
         Me.txtCd.TabIndex = 0
+        Me.txtCd.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtCd.orgNeedValidCheck = False
         Me.txtCd.orgInvalidCdClear = False
         '
