@@ -2655,6 +2655,7 @@ Partial Class ProductMasterForm
         '
         'ProductMasterForm
         '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1000, 700)
         Me.Controls.Add(Me.pnlSetumei)
