@@ -1,7 +1,7 @@
 Option Explicit On
 
 ''' <summary>
-''' マスタデータ参照（コードと名称だけのマスタ：倉庫、地区、各分類、回収方法、通貨、部署、見積摘要）。
+''' マスタデータ参照（コードと名称だけのマスタ：担当者、部課、事業所、倉庫、地区、各分類、回収方法、通貨、部署、見積摘要）。
 ''' FK02 の FK02_Search_* が genmFK02_Mode、gstrFK02_Sql、gblnFK02_initCd を設定して ShowDialog する。
 ''' 行が選ばれたら、そのモードの gusrFK02_* レコードに行の値を入れ、gblnFK02_Select を True にする。
 ''' 呼び出し元が前もって入れた項目（倉庫の JIGYOU_CD、品名分類の BNR_KBN など）は、行に列がなければそのまま残る。
@@ -123,6 +123,21 @@ Public Class FRM_FK02_002
                 If dr.Table.Columns.Contains("KIN_KETA") AndAlso Not IsDBNull(dr("KIN_KETA")) Then rec.KIN_KETA = CInt(dr("KIN_KETA"))
                 If dr.Table.Columns.Contains("RATE") AndAlso Not IsDBNull(dr("RATE")) Then rec.RATE = CDec(dr("RATE"))
                 FK02.gusrFK02_Tuka = rec
+            Case FK02.FK02Mode.Tanto
+                FK02.SetTantoRec(dr, FK02.gusrFK02_Tanto)
+            Case FK02.FK02Mode.Buka
+                Dim rec As FK02.gtypBuka_Rec = FK02.gusrFK02_Buka
+                rec.BUKA_CD = Col(dr, "BUKA_CD", rec.BUKA_CD)
+                rec.BUKA_NM = Col(dr, "BUKA_NM", rec.BUKA_NM)
+                rec.BUKA_RM = Col(dr, "BUKA_RM", rec.BUKA_RM)
+                rec.JIGYOU_CD = Col(dr, "JIGYOU_CD", rec.JIGYOU_CD)
+                FK02.gusrFK02_Buka = rec
+            Case FK02.FK02Mode.Jigyou
+                Dim rec As FK02.gtypJigyou_Rec = FK02.gusrFK02_Jigyou
+                rec.JIGYOU_CD = Col(dr, "JIGYOU_CD", rec.JIGYOU_CD)
+                rec.JIGYOU_NM = Col(dr, "JIGYOU_NM", rec.JIGYOU_NM)
+                rec.JIGYOU_RM = Col(dr, "JIGYOU_RM", rec.JIGYOU_RM)
+                FK02.gusrFK02_Jigyou = rec
             Case Else
                 ' 分類型のマスタ：先頭列がコード、2 列目が名称
                 Dim rec As FK02.gtypBnr_Rec = BnrRec(FK02.genmFK02_Mode)

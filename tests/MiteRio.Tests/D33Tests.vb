@@ -38,6 +38,7 @@ Public Class D33Tests
         FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M29_TANTO WHERE KAISYA_CD = @kai AND TAN_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -169,6 +170,41 @@ Public Class D33Tests
             Assert.Equal(1000D, CDec(Ctl(Of Ctl_GcColorNum)(f, "txtKin_1").Value))
             Assert.Equal("1,500", Ctl(Of Label)(f, "lblKeihiGokei").Text)
             Assert.Equal(CStr(sirDenNo), Ctl(Of Ctl_GcColorText)(f, "txtSirDenNo").Text.Trim)
+        End Using
+    End Sub
+
+    ''' <summary>担当者 F4：参照画面で選んだ担当者（ZT33、部課 0001）のコード・略名・事業所（本社）が入る</summary>
+    <Fact>
+    Public Sub TanCdF4_ChosenStaffFillsCodeNameAndOffice()
+        AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, SIYO_KBN) VALUES (@kai, 'ZT33', N'経費テスト担当者', N'経費担当', '0001', 1)",
+                                                  0, New SqlParameter("@kai", C_KAI))))
+        Using f As New FRM_D33_001()
+            f.Show()
+            Application.DoEvents()
+            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+            sir.Text = C_SIR
+            sir.Modified = True
+            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+            '参照画面：ZT33 の行に合わせて「選択」
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is FRM_FK02_002 AndAlso x.Visible)
+                        If dlg Is Nothing Then Return
+                        t.Stop()
+                        Dim grd As DataGridView = dlg.Controls.OfType(Of DataGridView).First()
+                        grd.CurrentCell = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).Trim = "ZT33").Cells(0)
+                        dlg.Controls.OfType(Of Panel).First().Controls.OfType(Of Button).First(Function(b) b.Text = "選択").PerformClick()
+                    End Sub
+                t.Start()
+                Invoke(f, "txtTanCd_KeyDown", tan, New KeyEventArgs(Keys.F4))
+            End Using
+            Assert.Equal("ZT33", tan.Text)
+            Assert.Equal("経費担当", Ctl(Of Label)(f, "lblTanRm").Text)
+            Assert.Equal("本社", Ctl(Of Label)(f, "lblJigyouRm").Text)
         End Using
     End Sub
 
