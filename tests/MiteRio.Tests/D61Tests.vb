@@ -7,7 +7,7 @@ Imports Xunit
 ''' 112 生産入力（D61）：部品構成のある完成品の生産伝票を更新（F5）で書き、完成品は入庫、部材（伝区 A11）は出庫として
 ''' 在庫（R31_SOUKO_HIN）が動くこと。画面は Main と同じく New ProductionInputForm で作って表示し、完成品コードを入れて Enter
 ''' （構成から部材の明細を作る）、F5 の処理を呼ぶ（表示が要る：xvfb-run）。SQL Server の代替と db/ の基本データが前提。
-''' 会社 0001・担当者 9999 で、運用設定の「倉庫を使う」を入れ（後で戻す）、倉庫 ZS61・完成品 ZH61K・部材 ZH61B（1個に2個）を作り、その生産伝票とともに後で消す。
+''' 会社 0001・担当者 9999（基本データで「倉庫を使う」）で、倉庫 ZS61・完成品 ZH61K・部材 ZH61B（1個に2個）を作り、その生産伝票とともに後で消す。
 ''' </summary>
 <Collection("FK01")>
 Public Class D61Tests
@@ -38,7 +38,6 @@ Public Class D61Tests
                 "DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD = @souko"}
             FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO))
         Next
-        FK01.gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = '0' WHERE KAISYA_CD = @kai AND UNYO_KEY = 'USE_SOUKO'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -46,8 +45,6 @@ Public Class D61Tests
 
     <Fact>
     Public Sub F5_ProductWithBillOfMaterials_SavesSlipAndMovesStock()
-        '在庫は倉庫ごと：運用設定の「倉庫を使う」を入れる（基本データは使わない）
-        Run("UPDATE C15_UNYO SET UNYO_VAL = '1' WHERE KAISYA_CD = @kai AND UNYO_KEY = 'USE_SOUKO'")
         Run("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SIYO_KBN) VALUES (@kai, @souko, N'生産倉庫', N'生産倉庫', 1)")
         Run("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KOUSEI_FL, ZAIKO_YOUHI, SOUKO_CD, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI)" &
             " VALUES (@kai, 'ZH61K', N'完成品', N'完成品', 1, 1, @souko, 1, N'個', 300)")
