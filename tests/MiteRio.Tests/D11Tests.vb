@@ -25,12 +25,14 @@ Public Class D11Tests
 
     Protected Overrides Sub Cleanup()
         Const C_DATA As String = "(SELECT DATA_NO FROM D11_URI_HD WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT11%')"
+        FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = @kai AND DEN_BNR_CD = '5' AND DATA_NO IN " & C_DATA, 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"D12_URI_BD", "DR12_URI_BD_LOG", "DR11_URI_HD_LOG", "D11_URI_HD"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_DATA, 0, New SqlParameter("@kai", C_KAI))
         Next
         For Each tbl As String In New String() {"R11_URINYUKN", "R12_SEIQ"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT11%'", 0, New SqlParameter("@kai", C_KAI))
         Next
+        FK01.gcnnMain.RunSql("DELETE FROM M54_TOKSK_HIN_TNK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT11%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT11%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT11%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
@@ -38,7 +40,7 @@ Public Class D11Tests
         Next
     End Sub
 
-    ''' <summary>請求先を兼ねる得意先（円・掛、得意先種別・口座種別 0、締・確定時刻あり：マスタの読込みが数値・日時に変える項目）と商品（数量単価 P、原単価 600、課税売上 A2、倉庫 0001）を1件ずつ</summary>
+    ''' <summary>請求先を兼ねる得意先（円・掛、得意先種別・口座種別 0、締・確定時刻あり：マスタの読込みが数値・日時に変える項目）と在庫品の商品（数量単価 P、原単価 600、課税売上 A2、倉庫 0001）を1件ずつ</summary>
     Private Shared Sub AddMasters()
         Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIME_YMD1, SIYO_KBN, GENKAKE_FL, SEK_PRN_FL," &
@@ -47,26 +49,30 @@ Public Class D11Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK), New SqlParameter("@nm", "売上テスト得意先"))))
         Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
             "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, TANI_NM, JUR_TANI_NM, TANKA_FL, G_TANKA_FL, ZAI_TANKA_FL, KAZEI_URICD," &
-            " KAZEI_SIRCD, SOUKO_CD, SIYO_KBN, HGEN_TNK_NUKI, HIRI_SUR, TUKA_CD, TRK_YMD, MNT_YMD)" &
-            " VALUES (@kai, @cd, @nm, @nm, '個', 'kg', 'P', 'P', 'P', 'A2', 'Q2', '0001', 1, 600, 1, 'JPY', GETDATE(), GETDATE())",
+            " KAZEI_SIRCD, SOUKO_CD, ZAIKO_YOUHI, SIYO_KBN, HGEN_TNK_NUKI, HIRI_SUR, TUKA_CD, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @nm, @nm, '個', 'kg', 'P', 'P', 'P', 'A2', 'Q2', '0001', 1, 1, 600, 1, 'JPY', GETDATE(), GETDATE())",
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "売上テスト商品"))))
+    End Sub
+
+    ''' <summary>画面を出して得意先を入れて Enter（新規入力：明細の初期行へ）、担当者を入れる</summary>
+    Private Shared Sub StartSale(ByVal f As FRM_D11_001)
+        f.Show()
+        Application.DoEvents()
+        Dim tok As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTokskCd")
+        tok.Text = C_TOK
+        tok.Modified = True
+        Invoke(f, "txtTokskCd_KeyDown", tok, New KeyEventArgs(Keys.Enter))
+        Application.DoEvents()
+        Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+        tan.Text = "9999"
+        tan.Modified = True
+        Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
     End Sub
 
     ''' <summary>画面で新規の売上伝票（商品 PI_Sur 個 × 1,000 円、伝区 PI_Denku：空なら初めの 510 のまま）を入れて F5：出たメッセージ</summary>
     Private Function SaveNewSale(Optional ByVal PI_Sur As Decimal = 5D, Optional ByVal PI_Denku As String = "") As List(Of String)
         Using f As New FRM_D11_001()
-            f.Show()
-            Application.DoEvents()
-            '得意先を入れて Enter：新規入力（明細の初期行）へ
-            Dim tok As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTokskCd")
-            tok.Text = C_TOK
-            tok.Modified = True
-            Invoke(f, "txtTokskCd_KeyDown", tok, New KeyEventArgs(Keys.Enter))
-            Application.DoEvents()
-            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
-            tan.Text = "9999"
-            tan.Modified = True
-            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            StartSale(f)
             If PI_Denku <> "" Then
                 '1明細目の伝区（項目3）：一覧から選ぶ
                 Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
@@ -104,6 +110,36 @@ Public Class D11Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
         Assert.Contains("伝票No[" & rows(0)("DEN_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>在庫品の明細は商品の倉庫 0001 を持ち、その倉庫の受払（R31_SOUKO_HIN）に出庫 -5 を書く</summary>
+    <Fact>
+    Public Sub F5_StockedProduct_CarriesItsWarehouseAndPostsTheStock()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewSale()
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT B.SOUKO_CD, R.SOUKO_CD AS R31_SOUKO, R.SUR FROM D11_URI_HD H INNER JOIN D12_URI_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " LEFT JOIN R31_SOUKO_HIN R ON R.KAISYA_CD = B.KAISYA_CD AND R.DEN_BNR_CD = '5' AND R.DATA_NO = B.DATA_NO AND R.MEI_SEQ = B.MEI_SEQ" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.TOKSK_CD = @cd", ds, "T", New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Assert.True(ds.Tables("T").Rows.Count = 1, String.Join(" / ", msgs))
+        Dim r As DataRow = ds.Tables("T").Rows(0)
+        Assert.Equal("0001|0001|-5", r("SOUKO_CD").ToString.Trim & "|" & r("R31_SOUKO").ToString.Trim & "|" & If(IsDBNull(r("SUR")), "", CDec(r("SUR")).ToString("0.##")))
+    End Sub
+
+    ''' <summary>得意先別の単価（M54_TOKSK_HIN_TNK）のある商品は、その単価 1,500 が明細の売上単価（項目24）に入る</summary>
+    <Fact>
+    Public Sub HinCd_TakesTheCustomersPriceFromM54()
+        AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M54_TOKSK_HIN_TNK (KAISYA_CD, TOKSK_CD, HIN_CD, TANKA_FL, KAKE_RATE, URI_TNK_NUKI, URI_TNK_KOMI, CNTER, INPMAN, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @hin, 'P', 0, 1500, 1650, 0, '9999', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK), New SqlParameter("@hin", C_HIN))))
+        Using f As New FRM_D11_001()
+            StartSale(f)
+            EnterCell(f, 4, C_HIN)
+            Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+            Assert.Equal(1500D, CDec(Ctl(Of FarPoint.Win.Spread.FpSpread)(f, "spd1").ActiveSheet.Cells(info.Fld(24).Dan, info.Fld(24).Retu).Value))
+        End Using
     End Sub
 
     ''' <summary>返品（伝区 511）は数量・金額が負で入り、請求（R12_SEIQ）を減らす：税抜の売上 5,000 に返品 2,000 で請求 3,000</summary>

@@ -19,6 +19,7 @@ Public Class D31Tests
     Private Const C_KAI As String = "0001"
     Private Const C_SIR As String = "ZT31A"
     Private Const C_HIN As String = "ZT31H"
+    Private Const C_LOTHIN As String = "ZT31L"
 
     Public Sub New()
         MyBase.New("D31", C_KAI)
@@ -33,6 +34,7 @@ Public Class D31Tests
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_MINE, 0, New SqlParameter("@kai", C_KAI))
         Next
         FK01.gcnnMain.RunSql("DELETE FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT31%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M55_SIRSK_HIN_TNK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT31%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT31%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT31%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
@@ -40,35 +42,51 @@ Public Class D31Tests
         Next
     End Sub
 
-    ''' <summary>仕入先（掛・月末締・円・請求時外税）と商品（仕入課税 Q2）を1件ずつ</summary>
+    ''' <summary>仕入先（掛・月末締・円・請求時外税）と在庫品の商品 2件（仕入課税 Q2、倉庫 0001）：ZT31H と、ロット管理の ZT31L</summary>
     Private Shared Sub AddMasters()
         Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
             "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, SIME_YMD1, OYA_FL, GENKAKE_FL, TAX_PROC_FL, TUKA_CD, SIRSK_SYUBETU, SHA_FL, FB_TESURYO, TRK_YMD, MNT_YMD)" &
             " VALUES (@kai, @cd, @cd, @nm, @nm, 1, 99, 1, 1, 0, 'JPY', '0', '0', '0', GETDATE(), GETDATE())",
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR), New SqlParameter("@nm", "仕入テスト仕入先"))))
         Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
-            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KAZEI_SIRCD, KAZEI_URICD, HIRI_SUR, SIYO_KBN, TANI_NM, JUR_TANI_NM, G_TANKA_FL, TUKA_CD, TRK_YMD, MNT_YMD)" &
-            " VALUES (@kai, @cd, @nm, @nm, 'Q2', 'A2', 1, 1, '個', 'kg', 'P', 'JPY', GETDATE(), GETDATE())",
-            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "仕入テスト商品"))))
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KAZEI_SIRCD, KAZEI_URICD, HIRI_SUR, SIYO_KBN, TANI_NM, JUR_TANI_NM, G_TANKA_FL, TUKA_CD, ZAIKO_YOUHI, SOUKO_CD, LOT_FL, TRK_YMD, MNT_YMD)" &
+            " SELECT @kai, @cd, @nm, @nm, 'Q2', 'A2', 1, 1, '個', 'kg', 'P', 'JPY', 1, '0001', 0, GETDATE(), GETDATE()" &
+            " UNION ALL SELECT @kai, @lot, @nm, @nm, 'Q2', 'A2', 1, 1, '個', 'kg', 'P', 'JPY', 1, '0001', 1, GETDATE(), GETDATE()",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@lot", C_LOTHIN), New SqlParameter("@nm", "仕入テスト商品"))))
     End Sub
 
-    ''' <summary>画面で新規の仕入伝票（商品 PI_Sur 個 × 500 円、伝区 PI_Denku：空なら初めの 110 のまま）を入れて F5：出たメッセージ</summary>
-    Private Function SaveNewPurchase(Optional ByVal PI_Sur As Decimal = 10D, Optional ByVal PI_Denku As String = "") As List(Of String)
+    ''' <summary>画面を出して仕入先を入れて Enter（明細入力へ）、担当者を入れる：明細のシート</summary>
+    Private Shared Function StartPurchase(ByVal f As FRM_D31_001) As SheetView
+        f.Show()
+        Application.DoEvents()
+        Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+        sir.Text = C_SIR
+        sir.Modified = True
+        Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+        Application.DoEvents()
+        Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+        tan.Text = "9999"
+        tan.Modified = True
+        Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+        Return Ctl(Of FpSpread)(f, "spd1").ActiveSheet
+    End Function
+
+    ''' <summary>先頭行 PI_Row の明細（2段）の商品コード（上段3列）を入れる。入力後の処理は明細エディタと同じもの</summary>
+    Private Shared Sub EnterHin(ByVal f As FRM_D31_001, ByVal PI_Row As Integer, ByVal PI_Hin As String)
+        Ctl(Of FpSpread)(f, "spd1").ActiveSheet.Cells(PI_Row, 3).Value = PI_Hin
+        Assert.Equal(0, FK02.FK02_Search_Hin(PI_Hin, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0))
+        Invoke(f, "SpdInput_On_HinCd_Input", PI_Row, FK02.gusrFK02_Hin, True)
+    End Sub
+
+    ''' <summary>
+    ''' 画面で新規の仕入伝票（商品 PI_Hin を PI_Sur 個 × 500 円、伝区 PI_Denku：空なら初めの 110 のまま、
+    ''' PI_LotNos があればそのロットNo ごとに1明細）を入れて F5：出たメッセージ
+    ''' </summary>
+    Private Function SaveNewPurchase(Optional ByVal PI_Sur As Decimal = 10D, Optional ByVal PI_Denku As String = "",
+                                     Optional ByVal PI_Hin As String = C_HIN, Optional ByVal PI_LotNos As String() = Nothing) As List(Of String)
         Using f As New FRM_D31_001()
-            f.Show()
-            Application.DoEvents()
-            '仕入先を入れて Enter：明細入力へ
-            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
-            sir.Text = C_SIR
-            sir.Modified = True
-            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
-            Application.DoEvents()
-            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
-            tan.Text = "9999"
-            tan.Modified = True
-            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
-            '1件目の明細（2段）：商品コード（上段3列）、数量（下段10列）、単価（下段13列）。入力後の処理は明細エディタと同じもの
-            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spd1").ActiveSheet
+            '明細（2段）：商品コード（上段3列）、ロットNo（項目9）、数量（下段10列）、単価（下段13列）
+            Dim sh As SheetView = StartPurchase(f)
             Assert.Equal("仕入110", sh.Cells(0, 2).Text.Trim)   '伝区（初期値 110）
             If PI_Denku <> "" Then
                 '伝区（上段2列）を一覧から選ぶ
@@ -78,13 +96,15 @@ Public Class D31Tests
                 cbo.Modified = True
                 Invoke(f, "CellUpdateFromEditor", New Object() {Nothing})
             End If
-            sh.Cells(0, 3).Value = C_HIN
-            Assert.Equal(0, FK02.FK02_Search_Hin(C_HIN, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0))
-            Invoke(f, "SpdInput_On_HinCd_Input", 0, FK02.gusrFK02_Hin, True)
-            sh.Cells(1, 10).Value = PI_Sur
-            Invoke(f, "SpdInput_On_Sur", 0, True)
-            sh.Cells(1, 13).Value = 500D
-            Invoke(f, "SpdInput_On_Tanka", 0, True)
+            Dim lots As String() = If(PI_LotNos, {""})
+            For i As Integer = 0 To lots.Length - 1
+                EnterHin(f, 2 * i, PI_Hin)
+                If lots(i) <> "" Then EnterCell(f, 9, lots(i), 2 * i)
+                sh.Cells(2 * i + 1, 10).Value = PI_Sur
+                Invoke(f, "SpdInput_On_Sur", 2 * i, True)
+                sh.Cells(2 * i + 1, 13).Value = 500D
+                Invoke(f, "SpdInput_On_Tanka", 2 * i, True)
+            Next
             Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
     End Function
@@ -128,6 +148,48 @@ Public Class D31Tests
         FK01.gcnnMain.ExecuteAdapter("SELECT SUM(ZEIOFF) AS KIN FROM R21_SIRSHA WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", ds, "R21",
                                      New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
         Assert.Equal(3000D, CDec(ds.Tables("R21").Rows(0)("KIN")))
+    End Sub
+
+    ''' <summary>在庫品の明細は商品の倉庫 0001 を持ち、その倉庫の受払（R31_SOUKO_HIN）に入庫 10 を書く</summary>
+    <Fact>
+    Public Sub F5_StockedProduct_CarriesItsWarehouseAndPostsTheStock()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewPurchase()
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT B.SOUKO_CD, R.SOUKO_CD AS R31_SOUKO, R.SUR FROM D31_SIR_HD H INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " LEFT JOIN R31_SOUKO_HIN R ON R.KAISYA_CD = B.KAISYA_CD AND R.DEN_BNR_CD = '1' AND R.DATA_NO = B.DATA_NO AND R.MEI_SEQ = B.MEI_SEQ" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd", ds, "T", New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Assert.True(ds.Tables("T").Rows.Count = 1, String.Join(" / ", msgs))
+        Dim r As DataRow = ds.Tables("T").Rows(0)
+        Assert.Equal("0001|0001|10", r("SOUKO_CD").ToString.Trim & "|" & r("R31_SOUKO").ToString.Trim & "|" & If(IsDBNull(r("SUR")), "", CDec(r("SUR")).ToString("0.##")))
+    End Sub
+
+    ''' <summary>ロット管理の商品は明細ごとのロットNo（項目9：明細に倉庫が付いて開く）で仕入れ、ロット（R33_LOT）と受払にそのロットで入る</summary>
+    <Fact>
+    Public Sub F5_LotProduct_BuysTwoLotNosAndRecordsTheLots()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewPurchase(PI_Hin:=C_LOTHIN, PI_LotNos:={"ZTLA", "ZTLB"})
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT B.LOT_NO, L.LOT_NO AS R33_LOT, R.LOT_NO AS R31_LOT FROM D31_SIR_HD H INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " LEFT JOIN R33_LOT L ON L.KAISYA_CD = B.KAISYA_CD AND L.LOT_RENBAN = B.LOT_RENBAN" &
+                                     " LEFT JOIN R31_SOUKO_HIN R ON R.KAISYA_CD = B.KAISYA_CD AND R.DEN_BNR_CD = '1' AND R.DATA_NO = B.DATA_NO AND R.MEI_SEQ = B.MEI_SEQ" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd ORDER BY B.MEI_SEQ", ds, "T", New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Assert.True(ds.Tables("T").Rows.Count = 2, String.Join(" / ", msgs))
+        Assert.Equal({"ZTLA|ZTLA|ZTLA", "ZTLB|ZTLB|ZTLB"}, ds.Tables("T").Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray.Select(Function(v) v.ToString.Trim))).ToArray)
+    End Sub
+
+    ''' <summary>仕入先別の単価（M55_SIRSK_HIN_TNK）のある商品は、その単価 800 が明細の仕入単価（下段13列）に入る</summary>
+    <Fact>
+    Public Sub HinCd_TakesTheSuppliersPriceFromM55()
+        AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M55_SIRSK_HIN_TNK (KAISYA_CD, HIN_CD, SIRSK_CD, TANKA_FL, SIR_TNK_NUKI, SIR_TNK_KOMI, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, @hin, @cd, 'P', 800, 880, '9999', GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@hin", C_HIN), New SqlParameter("@cd", C_SIR))))
+        Using f As New FRM_D31_001()
+            Dim sh As SheetView = StartPurchase(f)
+            EnterHin(f, 0, C_HIN)
+            Assert.Equal(800D, CDec(sh.Cells(1, 13).Value))
+        End Using
     End Sub
 
     <Fact>

@@ -130,10 +130,10 @@ Public MustInherit Class ProgramTestBase
         PI_Form.GetType().GetMethod(PI_Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(PI_Form, If(PI_Args.Length = 0, Nothing, PI_Args))
     End Sub
 
-    ''' <summary>1明細目の項目 PI_Fld のセルでエディタを開き、値を入れてセルへ反映する（画面で入力して Enter と同じ処理）</summary>
-    Protected Shared Sub EnterCell(ByVal PI_Form As Form, ByVal PI_Fld As Integer, ByVal PI_Value As Object)
+    ''' <summary>明細（先頭行 PI_FirstRow、既定は1明細目）の項目 PI_Fld のセルでエディタを開き、値を入れてセルへ反映する（画面で入力して Enter と同じ処理）</summary>
+    Protected Shared Sub EnterCell(ByVal PI_Form As Form, ByVal PI_Fld As Integer, ByVal PI_Value As Object, Optional ByVal PI_FirstRow As Integer = 0)
         Dim info As SpdComm2.gtypSpdInfo = CType(PI_Form.GetType().GetField("m_SpdInfo", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Form), SpdComm2.gtypSpdInfo)
-        Invoke(PI_Form, "ShowEditor", info.Fld(PI_Fld).Dan, info.Fld(PI_Fld).Retu, False, False)
+        Invoke(PI_Form, "ShowEditor", PI_FirstRow + info.Fld(PI_Fld).Dan, info.Fld(PI_Fld).Retu, False, False)
         Dim ed As Control = CType(PI_Form.GetType().GetField("m_curEditor", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(PI_Form), Control)
         If TypeOf ed Is Ctl_GcColorNum Then
             DirectCast(ed, Ctl_GcColorNum).Value = CDec(PI_Value)
