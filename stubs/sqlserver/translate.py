@@ -5,8 +5,9 @@
 # with an alias, ISNULL(x, ''), ROUND(x, n, 1), DECIMAL without precision, GETDATE(),
 # @parameters, @@ROWCOUNT, CREATE TABLE (types mapped, declared names kept in tsql.columns),
 # BACKUP DATABASE, SET, BEGIN/COMMIT/ROLLBACK TRAN, comparison operators written with a blank
-# inside (< =), trailing blanks of string literals compared with = / <> / IN (SQL Server pads
-# the shorter side), bare NULLs in a UNION branch (typed as the other branches' column, else
+# inside (< =), trailing blanks of strings compared with = / <> / < / > / <= / >= (also BETWEEN,
+# IN, CASE x WHEN: SQL Server pads the shorter side; compared as bpchar, a key's varchar columns
+# indexed as bpchar too), bare NULLs in a UNION branch (typed as the other branches' column, else
 # PostgreSQL makes them text), '' or all-blank literals against a number column (compared,
 # INSERT VALUES, UPDATE SET: 0). Identifiers are folded to lower case and
 # quoted, so PostgreSQL sees them case-insensitively as SQL Server does.
@@ -588,24 +589,41 @@ _NUMBER_TYPES = ("smallint", "integer", "int", "bigint", "numeric", "decimal", "
 _DT_COLON_MS = re.compile(r"^(\d{4}[/-]\d{1,2}[/-]\d{1,2}[ T]\d{1,2}:\d{2}:\d{2}):(\d{1,3})$")
 
 
+_STRING_TYPES = ("varchar", "char", "bpchar", "text", "nvarchar", "nchar")
+_STRING_FUNCS = {"RTRIM", "LTRIM", "LEFT", "RIGHT", "REPLACE", "SPACE", "REPLICATE"}
+
+
 def _kind(typ):
-    """'number' or 'datetime' for a type, else None."""
+    """'number', 'datetime' or 'string' for a type, else None."""
     if typ is None:
         return None
     s = (typ.sql(dialect="postgres") if isinstance(typ, exp.DataType) else str(typ)).lower()
     if s.startswith(("timestamp", "date")):
         return "datetime"
-    return "number" if s.startswith(_NUMBER_TYPES) else None
+    if s.startswith(_NUMBER_TYPES):
+        return "number"
+    return "string" if s.startswith(_STRING_TYPES) else None
+
+
+def _pick(kinds):
+    """The kind of what takes the kinds of its parts: a number or datetime (the first) before a string."""
+    kinds = [k for k in kinds if k]
+    return next((k for k in kinds if k != "string"), kinds[0] if kinds else None)
 
 
 def _expr_kind(e, types):
-    """'number' or 'datetime' for an expression, as far as it can be told from literals, casts,
+    """'number', 'datetime' or 'string' for an expression, as far as it can be told from literals, casts,
     the columns of its SELECT's tables (or derived tables) and what is built from them."""
     e = e.unalias()
     while isinstance(e, exp.Paren):
         e = e.this
     if isinstance(e, exp.Literal):
-        return None if e.is_string else "number"
+        return "string" if e.is_string else "number"
+    if isinstance(e, (exp.Substring, exp.Upper, exp.Lower, exp.Trim)) or \
+            (isinstance(e, exp.Anonymous) and str(e.this).upper() in _STRING_FUNCS):
+        return "string"
+    if isinstance(e, exp.Subquery) and isinstance(e.this, exp.Select) and e.this.expressions:
+        return _expr_kind(e.this.expressions[0], types)
     if isinstance(e, exp.Neg):
         return _expr_kind(e.this, types)
     if isinstance(e, exp.Cast):
@@ -616,13 +634,13 @@ def _expr_kind(e, types):
         return _expr_kind(e.this, types)
     if isinstance(e, (exp.Add, exp.Sub, exp.Mul, exp.Div)):
         k = {_expr_kind(e.this, types), _expr_kind(e.expression, types)}
-        return "number" if "number" in k else None
+        return "number" if "number" in k else ("string" if "string" in k and isinstance(e, exp.Add) else None)
     if isinstance(e, exp.Case):
         branches = [i.args.get("true") for i in e.args.get("ifs") or []] + [e.args.get("default")]
-        return next((k for k in (_expr_kind(b, types) for b in branches if b is not None) if k), None)
+        return _pick(_expr_kind(b, types) for b in branches if b is not None)
     if isinstance(e, exp.Coalesce) or (isinstance(e, exp.Anonymous) and str(e.this).upper() == "ISNULL"):
         args = [e.this] + list(e.expressions) if isinstance(e, exp.Coalesce) else list(e.expressions)
-        return next((k for k in (_expr_kind(a, types) for a in args) if k), None)
+        return _pick(_expr_kind(a, types) for a in args)
     if isinstance(e, exp.Column) and types is not None and not isinstance(e.this, exp.Star):
         sel = e.parent
         while sel is not None and not isinstance(sel, exp.Select):
@@ -640,12 +658,10 @@ def _expr_kind(e, types):
         items = (list(frm.expressions) if frm else []) + [j.this for j in sel.args.get("joins") or []]
         for it in items:
             if isinstance(it, exp.Subquery) and (qual is None or qual == (it.alias or "").lower()):
-                for b in _union_branches(it.this):
-                    for x in (b.expressions if b is not None else []):
-                        if x.alias_or_name.lower() == col:
-                            k = _expr_kind(x, types)
-                            if k:
-                                return k
+                k = _pick(_expr_kind(x, types) for b in _union_branches(it.this)
+                          for x in (b.expressions if b is not None else []) if x.alias_or_name.lower() == col)
+                if k:
+                    return k
     return None
 
 
@@ -677,7 +693,7 @@ def _type_empty_strings(tree, types):
             continue
         for i in range(len(branches[0].expressions)):
             items = [b.expressions[i] for b in branches]
-            kind = next((k for k in (_expr_kind(e, types) for e in items) if k), None)
+            kind = _pick(_expr_kind(e, types) for e in items)
             for e in items:
                 _typed_empty(e, kind)
     for c in list(tree.find_all(exp.Case)):
@@ -696,11 +712,44 @@ def _type_empty_strings(tree, types):
         _typed_empty(c.this, _expr_kind(c.expression, types))
 
 
+def _pad_compare(tree, types):
+    """SQL Server compares strings with =, <>, <, >, <=, >= (and BETWEEN, IN, CASE x WHEN) as if
+    the shorter were padded with blanks: trailing blanks do not count (LIKE aside). PostgreSQL
+    compares bpchar so, varchar and text not: string operands are compared as bpchar (a
+    parameter or a literal takes the type of the other side)."""
+    if types is None:
+        return
+    for c in list(tree.find_all(exp.EQ, exp.NEQ, exp.GT, exp.GTE, exp.LT, exp.LTE, exp.Between, exp.In, exp.Case)):
+        if isinstance(c, exp.Case):
+            ops = [c.this] + [i.this for i in c.args.get("ifs") or []] if c.this else []
+        elif isinstance(c, exp.Between):
+            ops = [c.this, c.args.get("low"), c.args.get("high")]
+        elif isinstance(c, exp.In):
+            ops = [c.this] + list(c.expressions)
+        else:
+            ops = [c.this, c.expression]
+        kinds = []
+        for o in sorted(ops, key=lambda o: not isinstance(o, exp.Literal)):  # literals first: quicker told
+            kinds.append((o, _expr_kind(o, types)))
+            if kinds[-1][1] in ("number", "datetime"):
+                break
+        else:
+            strings = [o for o, k in kinds if k == "string" and not isinstance(o, exp.Literal)]
+            if not strings and all(k or (isinstance(o, exp.Column) and o.name.startswith("__p_")) for o, k in kinds):
+                # literals and parameters only: a literal as bpchar makes the others bpchar too
+                strings = [o for o, k in kinds if k][:1]
+            for o in strings:
+                bp = exp.Cast(to=exp.Var(this="bpchar"))
+                o.replace(bp)
+                bp.set("this", o)
+
+
 def _select(toks, info):
     tree = _tsql_parse(_text(toks))
     names = _output_names(tree)
     _type_union_nulls(tree, info.get("types"))
     _type_empty_strings(tree, info.get("types"))
+    _pad_compare(tree, info.get("types"))
     sql = _pg(tree)
     lock = info.get("lock")
     if lock:
@@ -761,6 +810,7 @@ def _insert(toks, info):
     # INSERT ... SELECT '' AS col: SQL Server converts '' to the column's type (1900-01-01 for a date);
     # typed as text it goes through the assignment casts of support.sql
     sel = tree.expression if isinstance(tree, exp.Insert) else None
+    _pad_compare(tree, info.get("types"))
     if isinstance(sel, exp.Select):
         for e in sel.expressions:
             lit = e.this if isinstance(e, exp.Alias) else e
@@ -820,6 +870,7 @@ def _update(toks, info):
         tname = next((t for a, t in _from_targets(sel) if target.lower() in (a, t)), target)
         for l, r in zip(lhs, sel.expressions):
             _typed_empty(r, _kind(types(tname, l.lower())))
+    _pad_compare(sel, types)
     sets = ", ".join("%s = %s" % (qi(l), _piece(r)) for l, r in zip(lhs, sel.expressions))
     where = sel.args.get("where")
     where_sql = _piece(where.this) if where else None
@@ -899,6 +950,7 @@ def _delete(toks, info):
     if where_text:
         sel_text += " WHERE " + where_text
     sel = _tsql_parse(sel_text)
+    _pad_compare(sel, info.get("types"))
     where = sel.args.get("where")
     where_sql = _piece(where.this) if where else None
     if from_text is None:
@@ -992,7 +1044,7 @@ def create_table(toks):
                 end = i
                 break
     items = _split_commas(toks[p + 1:end])
-    defs, cols = [], []
+    defs, cols, keyed, texts = [], [], [], set()
     for it in items:
         w = _upw(it[0])
         if w in ("CONSTRAINT", "PRIMARY", "UNIQUE"):
@@ -1009,6 +1061,7 @@ def create_table(toks):
             po = next(i for i, t in enumerate(it) if t.text == "(")
             keys = [t.text for t in it[po:] if t.kind in ("word", "ident") and _upw(t) not in ("ASC", "DESC")]
             defs.append("%s (%s)" % (kind, ", ".join(qi(c) for c in keys)))
+            keyed.append(keys)
             continue
         if w in ("FOREIGN", "CHECK", "INDEX"):
             continue
@@ -1024,6 +1077,8 @@ def create_table(toks):
                 j += 1
             j += 1
         pgtype, prec, scale, maxlen = _map_type(tname, args)
+        if pgtype.startswith(("varchar", "text")):
+            texts.add(cname.lower())
         parts = [qi(cname), pgtype]
         rest = it[j:]
         k = 0
@@ -1071,6 +1126,11 @@ def create_table(toks):
         defs.append(" ".join(parts))
         cols.append((cname, tname.lower(), prec, scale, maxlen))
     sql = "CREATE TABLE %s (%s)" % (qi(name), ", ".join(defs))
+    for keys in keyed:
+        # the key again with its varchar columns as bpchar, as _pad_compare compares them
+        if texts & {c.lower() for c in keys}:
+            sql += "; CREATE INDEX ON %s (%s)" % (qi(name), ", ".join(
+                "(%s::bpchar)" % qi(c) if c.lower() in texts else qi(c) for c in keys))
     return Stmt("ddl", sql, created=(name, cols), curcmd=0)
 
 
