@@ -387,9 +387,9 @@ Public Module FK03Htu
                 ' no AND and closes the chain, so new filters go before it and must end with AND.
                 sb.AppendLine("WHERE ")
                 If iTarget <> 0 Then
-                    ' Only log rows with this LOG_FL value are read. Other log kinds never appear
-                    ' in the result.
-                    sb.AppendLine(" HH.LOG_FL = " & FKDef.genmLogKbn.Update & " AND ")
+                    ' From the log only deleted orders (LOG_FL 4) are read, as the other slip lookups
+                    ' do: an order that still stands comes from the current table.
+                    sb.AppendLine(" HH.LOG_FL = " & FKDef.genmLogKbn.Delete & " AND ")
                 End If
 
                 If m_JokenFk03Htu.IsNeedBdJoin Then

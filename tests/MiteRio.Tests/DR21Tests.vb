@@ -88,8 +88,9 @@ Public Class DR21Tests
 
     <Fact>
     Public Sub FromTheMenu_HtuNoEnter_ShowsTheHistory_FirstButtonShowsTheFirstVersion()
-        '12/1 に登録（Ｚ件名旧）した発注のログと、12/2 に修正（Ｚ件名新）した今の発注
+        '12/1 に登録（Ｚ件名旧）し 12/2 に修正（Ｚ件名新）した発注：D21 が書くとおり、登録と修正のログと今の発注
         For Each tbl As String() In {New String() {"DR21_HTU_HD_LOG", "DR22_HTU_BD_LOG", ", LOG_FL", ", 1", "Ｚ件名旧", "2026-12-01 10:00:00"},
+                                     New String() {"DR21_HTU_HD_LOG", "DR22_HTU_BD_LOG", ", LOG_FL", ", 3", "Ｚ件名新", "2026-12-02 10:00:00"},
                                      New String() {"D21_HTU_HD", "D22_HTU_BD", "", "", "Ｚ件名新", "2026-12-02 10:00:00"}}
             Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
                 "INSERT INTO " & tbl(0) & " (KAISYA_CD, HDATA_NO, HTU_NO, SIRSK_CD, KENMEI, GENKAKE_FL, TAX_PROC_FL, DEN_YMD, NOUKI_YMD, TAN_CD, TUKA_CD, TRK_YMD, MNT_YMD" & tbl(2) & ")" &
@@ -99,6 +100,10 @@ Public Class DR21Tests
                 "INSERT INTO " & tbl(1) & " (KAISYA_CD, HDATA_NO, HMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, SUR, TANKA, KIN, TRK_YMD, MNT_YMD) VALUES (@kai, @no, 1, 1, '210', 'ZT24H', 1, 100, 100, @mnt, @mnt)",
                 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", C_HDATA_NO), New SqlParameter("@mnt", CDate(tbl(5))))))
         Next
+        '発注Noの検索は今の発注と削除のログだけを返す：修正のログを足すと同じ発注が二度出て、入力のたびに選択画面が出た
+        Dim found As New List(Of FK03Htu.HtuRecord)
+        Assert.Equal(0, FK03Htu.GetDenpyoLstWithLog("990024", found, ""))
+        Assert.Single(found)
         FK01.gstrAddParam = New String() {""}      'メニューからの起動：データNo なし
         Using f As New FRM_DR21_001()
             Assert.Empty(WithMessages(f, Sub() f.Show(), Sub(texts) Application.DoEvents()).Where(Function(m) Not String.IsNullOrEmpty(m)))
