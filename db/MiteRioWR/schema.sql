@@ -1,7 +1,8 @@
 -- WebReport database MiteRioWR (C15_UNYO WR_DB_NAME): schema
 -- One CREATE TABLE per table the code uses; columns and types from the SQL the code sends.
 -- Text columns default to '' and number columns to 0, so rows the code inserts without a column read back
--- as the code expects. Dates are char(8) yyyyMMdd; TRK_YMD/MNT_YMD/CHG_YMD/OPE_DATE are datetime.
+-- as the code expects; ApplicationWRUsers.TOKSK_MAIL_FL has none (NULL, which 039 F93 reads as mail needed,
+-- as 114's InsertWRTokskUser leaves it out). Dates are char(8) yyyyMMdd; TRK_YMD/MNT_YMD/CHG_YMD/OPE_DATE are datetime.
 
 CREATE TABLE App_WR01_UNYO (
     UNYO_ID nvarchar(50) NULL DEFAULT '',
@@ -95,7 +96,7 @@ CREATE TABLE ApplicationWRUsers (
     TOKSK_RM nvarchar(400) NULL DEFAULT '',
     CONFIRMPASSWORD nvarchar(400) NULL DEFAULT '',
     PASSWORD nvarchar(400) NULL DEFAULT '',
-    TOKSK_MAIL_FL nvarchar(50) NULL DEFAULT '',
+    TOKSK_MAIL_FL nvarchar(50) NULL,
     TRK_YMD datetime NULL,
     MNT_YMD datetime NULL
 )

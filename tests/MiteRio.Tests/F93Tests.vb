@@ -38,16 +38,24 @@ Public Class F93Tests
         End If
     End Sub
 
-    ''' <summary>得意先（WebReport のアカウント PI_User）と、その公開中の帳簿 PI_User を1件</summary>
-    Private Shared Sub AddLedger(ByVal PI_Tok As String, ByVal PI_User As String, ByVal PI_DenNo As Integer)
+    ''' <summary>得意先（WebReport のアカウント PI_User：PI_ByF92 なら F92 の更新と同じ InsertWRTokskUser で）と、その公開中の帳簿 PI_User を1件</summary>
+    Private Shared Sub AddLedger(ByVal PI_Tok As String, ByVal PI_User As String, ByVal PI_DenNo As Integer, Optional ByVal PI_ByF92 As Boolean = False)
         Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
             "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, SIME_YMD1, SIYO_KBN, GENKAKE_FL, SEK_PRN_FL," &
             " SEIQ_SIM_YMD, TUKA_CD, TOKSK_SYUBETU, JIDO_KOZA_SYU, SIME_TIME, KAKUTEI_TIME, TRK_YMD, MNT_YMD, WR_USER_NAME)" &
             " VALUES (@kai, @cd, @cd, @cd, @cd, 99, 1, 1, 1, '20261099', 'JPY', 0, 0, '1900/01/01 00:00:00', '1900/01/01 00:00:00', GETDATE(), GETDATE(), @user)",
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", PI_Tok), New SqlParameter("@user", PI_User))))
-        Assert.Equal(0, CInt(MDL_FK30_WebReport.gcnnWReport.RunSql(
-            "INSERT INTO ApplicationWRUsers (ID, USERNAME, USERROLE, KEIYAKU_ID, USERMAIL, TOKSK_SIYO_KBN, TOKSK_MAIL_FL) VALUES (@user, @user, '0', @kei, @mail, '1', 'True')",
-            0, New SqlParameter("@user", PI_User), New SqlParameter("@kei", FK01.gunyWR_KEIYAKU_ID), New SqlParameter("@mail", PI_User.ToLower & "@localhost"))))
+        If PI_ByF92 Then
+            'F92 の更新と同じく、メール・契約者情報を読んでからアカウントを足す
+            Dim errMsg As String = ""
+            Assert.Equal(0, MDL_FK30_WebReport.GetWRMailInfo(errMsg))
+            Assert.Equal(0, MDL_FK30_WebReport.GetWRKeiyakuInfo(errMsg))
+            Assert.Equal(0, MDL_FK30_WebReport.InsertWRTokskUser(PI_User, PI_User, PI_User.ToLower & "@localhost", PI_Tok, errMsg))
+        Else
+            Assert.Equal(0, CInt(MDL_FK30_WebReport.gcnnWReport.RunSql(
+                "INSERT INTO ApplicationWRUsers (ID, USERNAME, USERROLE, KEIYAKU_ID, USERMAIL, TOKSK_SIYO_KBN, TOKSK_MAIL_FL) VALUES (@user, @user, '0', @kei, @mail, '1', 'True')",
+                0, New SqlParameter("@user", PI_User), New SqlParameter("@kei", FK01.gunyWR_KEIYAKU_ID), New SqlParameter("@mail", PI_User.ToLower & "@localhost"))))
+        End If
         Assert.Equal(0, CInt(MDL_FK30_WebReport.gcnnWReport.RunSql(
             "INSERT INTO App_WR11_CHOBO (CHOBO_ID, T_KBN, KEIYAKU_ID, DATA_NO, PG_ID, PG_NM, KOKAI_KBN, T_KIN, USER_NAME, STATUS, DEN_NO, DW_FILE_NM, H_YMD, H_HMS, T_CD, T_YMD, T_NM1)" &
             " VALUES (@user, 'tk', @kei, @no, 'DL11', '納品書', '1', '1000', @user, '1', @no, 'a.pdf', '20261214', '1000', @tok, '20261214', @tok)",
@@ -114,6 +122,43 @@ Public Class F93Tests
         Assert.Equal(2, sent.Length)
         Assert.Contains(sent, Function(t) t.Contains("zf93a@localhost"))
         Assert.Contains(sent, Function(t) t.Contains("zf93b@localhost"))
+    End Sub
+
+    ''' <summary>F92 の更新（InsertWRTokskUser、メール要否は書かない）で作ったアカウントの公開中の帳簿は、一覧のメール許可が「〇」で、選んで F10 を押すとそのアカウントへメールが届くこと</summary>
+    <Fact>
+    Public Sub F10_AccountMadeByF92_IsMailNeededAndGetsTheMail()
+        Dim errMsg As String = ""
+        Assert.Equal(0, MDL_FK30_WebReport.ConnectToWebReportDB(errMsg))
+        AddLedger("ZF93", "ZF93C", 3, True)
+        Dim mailDir As String = If(Environment.GetEnvironmentVariable("SMTP_DIR"), "/tmp/smtp-standin")
+        Dim before As New HashSet(Of String)(If(Directory.Exists(mailDir), Directory.GetFiles(mailDir, "*.eml"), New String() {}))
+
+        Using f As New PublicationSettingsForm()
+            f.Show()
+            Application.DoEvents()
+            Dim spd As FpSpread = Ctl(Of FpSpread)(f, "spdMain")
+            Dim bw = CType(f.GetType().GetProperty("bgWorkerHyoji", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
+            Dim wait As Action(Of List(Of String)) =
+                Sub(t)
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Do
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop While (bw.IsBusy OrElse Not f.Enabled) AndAlso sw.Elapsed.TotalSeconds < 30
+                End Sub
+            Ctl(Of Ctl_ColorRadio)(f, "KokaiKbnPublicRadio").Checked = True
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), wait))
+            Dim sh As SheetView = spd.ActiveSheet
+            Dim row As Integer = Enumerable.Range(0, sh.RowCount).Single(Function(r) sh.Cells(r, 18).Text = "ZF93C")
+            Assert.Equal("〇", sh.Cells(row, 17).Text)
+
+            DragRows(spd, row, row)
+            Ctl(Of CheckBox)(f, "chkMail").Checked = True
+            Dim texts As List(Of String) = WithMessages(f, Sub() Invoke(f, "SubF10Syori"), wait)
+            Assert.DoesNotContain(texts, Function(t) t IsNot Nothing AndAlso t.Contains("選択されていません"))
+        End Using
+
+        Assert.Single(Directory.GetFiles(mailDir, "*.eml").Where(Function(p) Not before.Contains(p) AndAlso File.ReadAllText(p).Contains("zf93c@localhost")))
     End Sub
 
 End Class
