@@ -51,7 +51,15 @@ Public Class FRM_FK02_002
 
     Private Sub FRM_FK02_002_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim ds As New DataSet
-        If FK01.gcnnMain.ExecuteAdapter(FK02.gstrFK02_Sql, ds, "") < 0 Then
+        Dim strSql As String = FK02.gstrFK02_Sql
+        Dim prms As New List(Of SqlClient.SqlParameter)
+        If FK02.genmFK02_Mode = FK02.FK02Mode.Tanto Then
+            ' 担当者：渡された事業所（事業所が空の担当者も。FRM_FK02_001 の事業所の絞り込みと同じ）・部課の担当者だけ
+            strSql = "SELECT * FROM (" & strSql & ") AS T WHERE (@JIGYOU_CD = '' OR T.JIGYOU_CD = @JIGYOU_CD OR T.JIGYOU_CD = '') AND (@BUKA_CD = '' OR T.BUKA_CD = @BUKA_CD)"
+            prms.Add(New SqlClient.SqlParameter("@JIGYOU_CD", FK02.gusrFK02_Tanto.JIGYOU_CD))
+            prms.Add(New SqlClient.SqlParameter("@BUKA_CD", FK02.gusrFK02_Tanto.BUKA_CD))
+        End If
+        If FK01.gcnnMain.ExecuteAdapter(strSql, ds, "", prms.ToArray()) < 0 Then
             MsgBox("マスタの読み込みに失敗しました。", MsgBoxStyle.Critical, C_MSGBOX_TITLE)
             Me.Close()
             Exit Sub
