@@ -39,6 +39,8 @@ Public Class D33Tests
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M29_TANTO WHERE KAISYA_CD = @kai AND TAN_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M28_BUKA WHERE KAISYA_CD = @kai AND BUKA_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M20_JIGYOUSYO WHERE KAISYA_CD = @kai AND JIGYOU_CD LIKE 'ZT33%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -206,6 +208,53 @@ Public Class D33Tests
             Assert.Equal("経費担当", Ctl(Of Label)(f, "lblTanRm").Text)
             Assert.Equal("本社", Ctl(Of Label)(f, "lblJigyouRm").Text)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' 担当者 F4：運用設定 KNSK_INIT_JIGYOU が 1（ログインの事業所）なら参照画面はログインの事業所（本社）と事業所が空の担当者だけを出し、
+    ''' 別の事業所（ZT33）の担当者は出さない。0（なし）ならすべて出す
+    ''' </summary>
+    <Fact>
+    Public Sub TanCdF4_ListsLoginOfficeStaffWhenKnskInitJigyouIsLogin()
+        AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M20_JIGYOUSYO (KAISYA_CD, JIGYOU_CD, JIGYOU_NM, JIGYOU_RM) VALUES (@kai, 'ZT33', N'支店', N'支店')", 0, New SqlParameter("@kai", C_KAI))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M28_BUKA (KAISYA_CD, BUKA_CD, BUKA_NM, BUKA_RM, JIGYOU_CD) VALUES (@kai, 'ZT33', N'支店', N'支店', 'ZT33')", 0, New SqlParameter("@kai", C_KAI))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, SIYO_KBN) VALUES (@kai, 'ZT33S', N'支店担当者', N'支店', 'ZT33', 1), (@kai, 'ZT33N', N'部課なし', N'部課なし', '', 1)",
+                                                  0, New SqlParameter("@kai", C_KAI))))
+        Dim saved As Integer = FK01.gunyKNSK_INIT_JIGYOU
+        Try
+            For Each kbn As FKDef.genmKnskInitJigyou In New FKDef.genmKnskInitJigyou() {FKDef.genmKnskInitJigyou.LoginJigyou, FKDef.genmKnskInitJigyou.Nasi}
+                FK01.gunyKNSK_INIT_JIGYOU = kbn
+                Dim codes As New List(Of String)
+                Using f As New FRM_D33_001()
+                    f.Show()
+                    Application.DoEvents()
+                    Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+                    sir.Text = C_SIR
+                    sir.Modified = True
+                    Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+                    Application.DoEvents()
+                    '参照画面の担当者コードを読んで閉じる
+                    Using t As New Timer With {.Interval = 200}
+                        AddHandler t.Tick,
+                            Sub()
+                                Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is FRM_FK02_002 AndAlso x.Visible)
+                                If dlg Is Nothing Then Return
+                                t.Stop()
+                                codes.AddRange(dlg.Controls.OfType(Of DataGridView).First().Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value).Trim))
+                                dlg.Close()
+                            End Sub
+                        t.Start()
+                        Invoke(f, "txtTanCd_KeyDown", Ctl(Of Ctl_GcColorText)(f, "txtTanCd"), New KeyEventArgs(Keys.F4))
+                    End Using
+                End Using
+                Assert.Contains("9999", codes)
+                Assert.Contains("ZT33N", codes)
+                Assert.Equal(kbn = FKDef.genmKnskInitJigyou.Nasi, codes.Contains("ZT33S"))
+            Next
+        Finally
+            FK01.gunyKNSK_INIT_JIGYOU = saved
+        End Try
     End Sub
 
 End Class
