@@ -249,6 +249,7 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(v As FpSpread)
                 mOwner = v
+                mSelection.Changed = AddressOf OnChanged   ' a change through Models.Selection repaints the grid
             End Set
         End Property
 
