@@ -536,6 +536,12 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(v As String)
                 ForEach(Sub(d) d.DataField = v)
+                ' a bound sheet's column shows its field at once (a child sheet is bound before the form names its fields)
+                If A.Kind = AreaKind.Data AndAlso First >= 0 Then
+                    For i = First To Last
+                        A.Sheet.BindDataColumn(i, v)
+                    Next
+                End If
             End Set
         End Property
 

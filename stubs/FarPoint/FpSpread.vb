@@ -1,10 +1,11 @@
 ' Stand-in for the FarPoint Spread grid (vendor library not available here): the grid control.
 ' FpSpread is a WinForms Control holding sheets. It draws the active sheet (column/row headers, cells
-' through their cell types, grid lines, borders, spans, selection, active cell, sheet tabs), scrolls
+' through their cell types, grid lines, borders, spans, selection, active cell, sheet tabs) with a
+' row's open child sheet under the row (opened by its +/- box), scrolls
 ' with scroll bars and the wheel, moves the active cell by mouse and keys, edits text-like cells in a
 ' TextBox over the cell, toggles check boxes, presses buttons, resizes columns by dragging a header
 ' edge, and raises the events the forms handle (CellClick, CellDoubleClick, EnterCell, LeaveCell,
-' ButtonClicked, TopChange, LeftChange, ColumnWidthChanged, ...).
+' ButtonClicked, TopChange, LeftChange, ColumnWidthChanged, Expand, ChildViewCreated, ...).
 Imports System.ComponentModel
 Imports System.Drawing
 Imports FarPoint.Win.Spread.CellType
@@ -322,7 +323,7 @@ Namespace FarPoint.Win.Spread
         Private Function RowsFit(sh As SheetView, first As Integer, last As Integer, avail As Integer) As Boolean
             Dim h = 0
             For r = first To last
-                If sh.RowAxis.Visible(r) Then h += CInt(sh.RowAxis.Size(r))
+                If sh.RowAxis.Visible(r) Then h += RowExtent(sh, r)
             Next
             Return h <= avail
         End Function
@@ -341,7 +342,7 @@ Namespace FarPoint.Win.Spread
             Dim minI = If(rows, sh.FrozenRowCount, sh.FrozenColumnCount)
             Dim total = 0, first = last
             For i = last To minI Step -1
-                If ax.Visible(i) Then total += CInt(ax.Size(i))
+                If ax.Visible(i) Then total += If(rows, RowExtent(sh, i), CInt(ax.Size(i)))
                 If total > avail AndAlso i <> last Then Exit For
                 first = i
             Next
@@ -439,7 +440,7 @@ Namespace FarPoint.Win.Spread
             While r2 < trailingStart AndAlso y < limit
                 If sh.RowAxis.Visible(r2) Then
                     Dim h = CInt(sh.RowAxis.Size(r2))
-                    res.Add(Tuple.Create(r2, y, h)) : y += h
+                    res.Add(Tuple.Create(r2, y, h)) : y += RowExtent(sh, r2)
                 End If
                 r2 += 1
             End While
@@ -484,7 +485,7 @@ Namespace FarPoint.Win.Spread
             End If
             Dim totalH = 0
             For r = 0 To sh.RowCount - 1
-                If sh.RowAxis.Visible(r) Then totalH += CInt(sh.RowAxis.Size(r))
+                If sh.RowAxis.Visible(r) Then totalH += RowExtent(sh, r)
                 If totalH > 100000 Then Exit For
             Next
             Dim totalW = 0
@@ -519,7 +520,7 @@ Namespace FarPoint.Win.Spread
         End Sub
 
         Friend Sub SheetChanged(sheet As SheetView)
-            If sheet Is ActiveSheet Then LayoutChanged()
+            If sheet Is ActiveSheet OrElse (sheet.Parent IsNot Nothing AndAlso sheet.Parent Is ActiveSheet) Then LayoutChanged()
         End Sub
 
         Friend Sub SheetsChanged()
@@ -574,6 +575,7 @@ Namespace FarPoint.Win.Spread
                 Next
             Next
             g.ResetClip()
+            PaintChildSheets(g, sh, font)
             ' column header rows
             Dim chh = ColHeaderHeight(sh)
             If chh > 0 Then
@@ -610,6 +612,7 @@ Namespace FarPoint.Win.Spread
                         PaintCell(g, sh, rh, rr.Item1, cc.Item1, New Rectangle(cc.Item2, rr.Item2, cc.Item3, rr.Item3), rows, hcols, font)
                     Next
                 Next
+                PaintToggles(g, sh, rows)
                 g.ResetClip()
             End If
             If rhw > 0 AndAlso chh > 0 Then
@@ -682,7 +685,8 @@ Namespace FarPoint.Win.Spread
                 End If
             End If
             If style.Border IsNot Nothing Then style.Border.Draw(g, rect)
-            If isData AndAlso r = sh.ActiveRowIndex AndAlso c = sh.ActiveColumnIndex AndAlso sh.OperationMode <> OperationMode.RowMode AndAlso
+            If isData AndAlso r = sh.ActiveRowIndex AndAlso c = sh.ActiveColumnIndex AndAlso (sh.Parent Is Nothing OrElse sh Is ActiveView.GetSheetView()) AndAlso
+               sh.OperationMode <> OperationMode.RowMode AndAlso
                sh.OperationMode <> OperationMode.SingleSelect AndAlso sh.OperationMode <> OperationMode.MultiSelect Then
                 Using p As New Pen(Color.Black, 2)
                     g.DrawRectangle(p, rect.X + 1, rect.Y + 1, rect.Width - 2, rect.Height - 2)
@@ -821,6 +825,20 @@ Namespace FarPoint.Win.Spread
                 ActiveSheetIndex = tabIdx
                 Return
             End If
+            ' a row's +/- box opens or closes its child sheet
+            Dim toggleRow = If(e.Button = MouseButtons.Left, ToggleAt(e.Location), -1)
+            If toggleRow >= 0 Then
+                StopCellEditing()
+                Dim expand = Not sh.IsRowExpanded(toggleRow)
+                sh.ExpandRow(toggleRow, expand)
+                RaiseEvent Expand(Me, New ExpandEventArgs(View, toggleRow, expand))
+                Return
+            End If
+            Dim child As SheetView = Nothing, childKind As AreaKind, childRow, childCol As Integer
+            If ChildHitTest(e.Location, child, childKind, childRow, childCol) Then
+                ChildClick(child, childKind, childRow, childCol, e)
+                Return
+            End If
             If e.Button = MouseButtons.Left Then
                 Dim isRow As Boolean
                 Dim edge = ResizeEdgeAt(e.Location, isRow)
@@ -837,6 +855,8 @@ Namespace FarPoint.Win.Spread
             Dim args As New CellClickEventArgs(View, row, col, e.X, e.Y, e.Button, kind = AreaKind.ColumnHeader, kind = AreaKind.RowHeader)
             RaiseEvent CellClick(Me, args)
             If args.Cancel Then Return
+            ' a click on the sheet's own cells takes the focus back from a child sheet
+            If kind = AreaKind.Data AndAlso mActiveView IsNot Nothing AndAlso mActiveView.GetSheetView() IsNot sh Then ActiveView = Nothing
             Select Case kind
                 Case AreaKind.Data
                     Dim wasActive = row = sh.ActiveRowIndex AndAlso col = sh.ActiveColumnIndex
@@ -951,6 +971,11 @@ Namespace FarPoint.Win.Spread
         Protected Overrides Sub OnMouseDoubleClick(e As MouseEventArgs)
             MyBase.OnMouseDoubleClick(e)
             Dim kind As AreaKind, row, col As Integer
+            Dim child As SheetView = Nothing
+            If ChildHitTest(e.Location, child, kind, row, col) Then
+                RaiseEvent CellDoubleClick(Me, New CellClickEventArgs(New SpreadView(Me, child), row, col, e.X, e.Y, e.Button, kind = AreaKind.ColumnHeader, False))
+                Return
+            End If
             If Not HitTest(e.Location, kind, row, col) Then Return
             Dim args As New CellClickEventArgs(View, row, col, e.X, e.Y, e.Button, kind = AreaKind.ColumnHeader, kind = AreaKind.RowHeader)
             RaiseEvent CellDoubleClick(Me, args)
@@ -968,7 +993,10 @@ Namespace FarPoint.Win.Spread
 #Region "keyboard"
         Protected Overrides Function IsInputKey(keyData As Keys) As Boolean
             Select Case keyData And Keys.KeyCode
-                Case Keys.Up, Keys.Down, Keys.Left, Keys.Right, Keys.Tab, Keys.Enter, Keys.Escape, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
+                Case Keys.Up, Keys.Down
+                    ' a grid with child sheets leaves Up/Down to the form's ProcessDialogKey (the line lookups move between orders and lines there)
+                    Return ActiveSheet Is Nothing OrElse Not ActiveSheet.IsHierarchical
+                Case Keys.Left, Keys.Right, Keys.Tab, Keys.Enter, Keys.Escape, Keys.Home, Keys.End, Keys.PageUp, Keys.PageDown
                     Return True
             End Select
             Return MyBase.IsInputKey(keyData)
@@ -984,6 +1012,8 @@ Namespace FarPoint.Win.Spread
                 e.Handled = True
                 Return
             End If
+            ' while a child sheet is active, and for Ctrl+Enter (which opens or closes a row), the grid moves nowhere
+            If ActiveView.GetSheetView() IsNot sh OrElse (e.KeyCode = Keys.Enter AndAlso e.Control AndAlso sh.IsHierarchical) Then Return
             Dim r = sh.ActiveRowIndex, c = sh.ActiveColumnIndex
             Dim editing = mEditRow >= 0
             Select Case e.KeyCode
@@ -1217,11 +1247,144 @@ Namespace FarPoint.Win.Spread
 #End Region
 
 #Region "hierarchy"
+        ' An open row's child sheet is drawn under the row, indented, with its column header and all its rows.
+        Private Const ChildIndent As Integer = 16
+        Private Const ToggleSize As Integer = 9
+
         Friend Sub RaiseChildViewCreated(child As SheetView)
-            RaiseEvent Expand(Me, New ExpandEventArgs(View, child.ParentRowIndex, True))
             RaiseEvent ChildViewCreated(Me, New ChildViewCreatedEventArgs(child))
+        End Sub
+
+        Friend Sub RaiseChildWorkbookCreated(child As SheetView)
             RaiseEvent ChildWorkbookCreated(Me, New ChildWorkbookCreatedEventArgs(New SpreadView(Me, child)))
         End Sub
+
+        ''' <summary>A row's height with its open child sheet under it.</summary>
+        Private Function RowExtent(sh As SheetView, r As Integer) As Integer
+            Dim h = CInt(sh.RowAxis.Size(r))
+            Dim child = sh.ExpandedChild(r)
+            If child Is Nothing Then Return h
+            h += ColHeaderHeight(child)
+            For i = 0 To child.RowCount - 1
+                If child.RowAxis.Visible(i) Then h += CInt(child.RowAxis.Size(i))
+            Next
+            Return h
+        End Function
+
+        ''' <summary>The open child sheets shown, each with its place under its row.</summary>
+        Private Function ChildBlocks(sh As SheetView) As List(Of Tuple(Of SheetView, Rectangle))
+            Dim res As New List(Of Tuple(Of SheetView, Rectangle))
+            Dim d = DataRect()
+            For Each rr In VisibleRows(sh)
+                Dim child = sh.ExpandedChild(rr.Item1)
+                If child Is Nothing Then Continue For
+                res.Add(Tuple.Create(child, New Rectangle(d.Left + ChildIndent, rr.Item2 + rr.Item3, Math.Max(0, d.Width - ChildIndent),
+                                                          RowExtent(sh, rr.Item1) - rr.Item3)))
+            Next
+            Return res
+        End Function
+
+        ''' <summary>Where a child sheet's header rows, rows and columns go in its place (index, position, size).</summary>
+        Private Sub ChildLayout(child As SheetView, place As Rectangle, hdrRows As List(Of Tuple(Of Integer, Integer, Integer)),
+                                rows As List(Of Tuple(Of Integer, Integer, Integer)), cols As List(Of Tuple(Of Integer, Integer, Integer)))
+            Dim y = place.Top
+            Dim hax = child.StoreOf(AreaKind.ColumnHeader).Rows
+            For r = 0 To If(child.AreaVisible(AreaKind.ColumnHeader), hax.Count, 0) - 1
+                If hax.Visible(r) Then hdrRows.Add(Tuple.Create(r, y, CInt(hax.Size(r)))) : y += CInt(hax.Size(r))
+            Next
+            For r = 0 To child.RowCount - 1
+                If child.RowAxis.Visible(r) Then rows.Add(Tuple.Create(r, y, CInt(child.RowAxis.Size(r)))) : y += CInt(child.RowAxis.Size(r))
+            Next
+            Dim x = place.Left
+            For c = 0 To child.ColumnCount - 1
+                If child.ColAxis.Visible(c) Then cols.Add(Tuple.Create(c, x, CInt(child.ColAxis.Size(c)))) : x += CInt(child.ColAxis.Size(c))
+            Next
+        End Sub
+
+        Private Sub PaintChildSheets(g As Graphics, sh As SheetView, font As Font)
+            Dim d = DataRect()
+            For Each blk In ChildBlocks(sh)
+                Dim child = blk.Item1
+                Dim hdr As New List(Of Tuple(Of Integer, Integer, Integer)), rows As New List(Of Tuple(Of Integer, Integer, Integer))
+                Dim cols As New List(Of Tuple(Of Integer, Integer, Integer))
+                ChildLayout(child, blk.Item2, hdr, rows, cols)
+                g.SetClip(Rectangle.Intersect(blk.Item2, d))
+                For Each part In {Tuple.Create(child.Area(AreaKind.ColumnHeader), hdr), Tuple.Create(child.Area(AreaKind.Data), rows)}
+                    For Each rr In part.Item2
+                        For Each cc In cols
+                            PaintCell(g, child, part.Item1, rr.Item1, cc.Item1, New Rectangle(cc.Item2, rr.Item2, cc.Item3, rr.Item3), part.Item2, cols, font)
+                        Next
+                    Next
+                Next
+                g.ResetClip()
+            Next
+        End Sub
+
+        ''' <summary>The child sheet cell (or column header cell) at a point.</summary>
+        Private Function ChildHitTest(pt As Point, ByRef child As SheetView, ByRef kind As AreaKind, ByRef row As Integer, ByRef col As Integer) As Boolean
+            Dim sh = ActiveSheet
+            If sh Is Nothing OrElse Not sh.IsHierarchical OrElse Not DataRect().Contains(pt) Then Return False
+            For Each blk In ChildBlocks(sh)
+                If Not blk.Item2.Contains(pt) Then Continue For
+                Dim hdr As New List(Of Tuple(Of Integer, Integer, Integer)), rows As New List(Of Tuple(Of Integer, Integer, Integer))
+                Dim cols As New List(Of Tuple(Of Integer, Integer, Integer))
+                ChildLayout(blk.Item1, blk.Item2, hdr, rows, cols)
+                Dim cc = cols.FirstOrDefault(Function(x) pt.X >= x.Item2 AndAlso pt.X < x.Item2 + x.Item3)
+                Dim rr = rows.FirstOrDefault(Function(x) pt.Y >= x.Item2 AndAlso pt.Y < x.Item2 + x.Item3)
+                Dim hr = hdr.FirstOrDefault(Function(x) pt.Y >= x.Item2 AndAlso pt.Y < x.Item2 + x.Item3)
+                If cc Is Nothing OrElse (rr Is Nothing AndAlso hr Is Nothing) Then Return False
+                child = blk.Item1 : col = cc.Item1
+                kind = If(rr Is Nothing, AreaKind.ColumnHeader, AreaKind.Data)
+                row = If(rr Is Nothing, hr.Item1, rr.Item1)
+                Return True
+            Next
+            Return False
+        End Function
+
+        ''' <summary>A click in a child sheet: CellClick, then a data cell makes the child sheet's view the active one and its
+        ''' cell the active cell (EnterCell).</summary>
+        Private Sub ChildClick(child As SheetView, kind As AreaKind, row As Integer, col As Integer, e As MouseEventArgs)
+            Dim cv As New SpreadView(Me, child)
+            Dim args As New CellClickEventArgs(cv, row, col, e.X, e.Y, e.Button, kind = AreaKind.ColumnHeader, False)
+            RaiseEvent CellClick(Me, args)
+            If args.Cancel OrElse kind <> AreaKind.Data Then Return
+            StopCellEditing()
+            If ActiveView.GetSheetView() IsNot child Then ActiveView = cv
+            If row <> child.ActiveRowIndex OrElse col <> child.ActiveColumnIndex Then
+                child.SetActiveCell(row, col)
+                RaiseEvent EnterCell(Me, New EnterCellEventArgs(cv, row, col))
+            End If
+            Invalidate()
+        End Sub
+
+        ''' <summary>The +/- box at the left of the row header of a row with child rows.</summary>
+        Private Function ToggleRect(rowTop As Integer, rowHeight As Integer) As Rectangle
+            Return New Rectangle(GridRect().Left + 4, rowTop + (rowHeight - ToggleSize) \ 2, ToggleSize, ToggleSize)
+        End Function
+
+        Private Sub PaintToggles(g As Graphics, sh As SheetView, rows As List(Of Tuple(Of Integer, Integer, Integer)))
+            If Not sh.IsHierarchical OrElse RowHeaderWidth(sh) <= ToggleSize + 4 Then Return
+            For Each rr In rows
+                If Not sh.HasChildRows(rr.Item1) Then Continue For
+                Dim b = ToggleRect(rr.Item2, rr.Item3)
+                g.FillRectangle(Brushes.White, b)
+                g.DrawRectangle(Pens.DimGray, b)
+                g.DrawLine(Pens.Black, b.Left + 2, b.Top + 4, b.Right - 2, b.Top + 4)
+                If Not sh.IsRowExpanded(rr.Item1) Then g.DrawLine(Pens.Black, b.Left + 4, b.Top + 2, b.Left + 4, b.Bottom - 2)
+            Next
+        End Sub
+
+        ''' <summary>The row whose +/- box is at a point, else -1.</summary>
+        Private Function ToggleAt(pt As Point) As Integer
+            Dim sh = ActiveSheet
+            If sh Is Nothing OrElse Not sh.IsHierarchical OrElse RowHeaderWidth(sh) <= ToggleSize + 4 Then Return -1
+            For Each rr In VisibleRows(sh)
+                Dim b = ToggleRect(rr.Item2, rr.Item3)
+                b.Inflate(2, 2)
+                If b.Contains(pt) AndAlso sh.HasChildRows(rr.Item1) Then Return rr.Item1
+            Next
+            Return -1
+        End Function
 #End Region
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit

@@ -1,7 +1,8 @@
 ' Stand-in for the FarPoint Spread grid (vendor library not available here): one sheet of a grid.
 ' A SheetView holds its data area and header areas (CellStore), sheet-level looks (skin, grid lines,
 ' colours, frozen rows/columns), the active cell, the selection, row/column insertion, moving, sorting,
-' borders and data binding (a snapshot of a DataTable's rows, by DataField or by position).
+' borders and data binding (a snapshot of a DataTable's rows, by DataField or by position), and the
+' rows' child sheets (each bound to its row's child rows of the bound DataSet's relation).
 Imports System.ComponentModel
 Imports System.Drawing
 Imports FarPoint.Win.Spread.CellType
@@ -814,31 +815,38 @@ Namespace FarPoint.Win.Spread
                 End If
                 If tbl Is Nothing Then Return ' unbinding keeps the rows shown
                 If rowsSrc Is Nothing Then rowsSrc = tbl.Rows.Cast(Of DataRow).Where(Function(x) x.RowState <> DataRowState.Deleted).ToList()
-                If AutoGenerateColumns Then
-                    ColumnCount = tbl.Columns.Count
-                    For i = 0 To tbl.Columns.Count - 1
-                        mColAxis.Get(i).DataField = tbl.Columns(i).ColumnName
-                        HeaderLabel(AreaKind.ColumnHeader, i) = tbl.Columns(i).ColumnName
-                    Next
-                End If
-                mBoundRows = Nothing
-                RowCount = 0
-                Dim list = rowsSrc.ToList()
-                RowCount = list.Count
-                For c = 0 To ColumnCount - 1
-                    Dim field = mColAxis.Peek(c)?.DataField
-                    Dim idx = If(String.IsNullOrEmpty(field), If(AutoGenerateColumns, c, -1), tbl.Columns.IndexOf(field))
-                    If idx < 0 OrElse idx >= tbl.Columns.Count Then Continue For
-                    For r = 0 To list.Count - 1
-                        Dim o = list(r)(idx)
-                        mData.Get(r, c).Value = If(o Is DBNull.Value, Nothing, o)
-                    Next
-                Next
-                mBoundTable = tbl
-                mBoundRows = list
-                OnChanged()
+                ' new rows: the child sheets of the old ones go
+                mChildren = Nothing
+                mExpanded.Clear()
+                BindRows(tbl, rowsSrc.ToList())
             End Set
         End Property
+
+        ''' <summary>Shows the rows of a table, each column its DataField (generated from the table where AutoGenerateColumns).</summary>
+        Private Sub BindRows(tbl As DataTable, list As List(Of DataRow))
+            If AutoGenerateColumns Then
+                ColumnCount = tbl.Columns.Count
+                For i = 0 To tbl.Columns.Count - 1
+                    mColAxis.Get(i).DataField = tbl.Columns(i).ColumnName
+                    HeaderLabel(AreaKind.ColumnHeader, i) = tbl.Columns(i).ColumnName
+                Next
+            End If
+            mBoundRows = Nothing
+            RowCount = 0
+            RowCount = list.Count
+            For c = 0 To ColumnCount - 1
+                Dim field = mColAxis.Peek(c)?.DataField
+                Dim idx = If(String.IsNullOrEmpty(field), If(AutoGenerateColumns, c, -1), tbl.Columns.IndexOf(field))
+                If idx < 0 OrElse idx >= tbl.Columns.Count Then Continue For
+                For r = 0 To list.Count - 1
+                    Dim o = list(r)(idx)
+                    mData.Get(r, c).Value = If(o Is DBNull.Value, Nothing, o)
+                Next
+            Next
+            mBoundTable = tbl
+            mBoundRows = list
+            OnChanged()
+        End Sub
 
         <NonSerialized> Private mBoundTable As DataTable
         <NonSerialized> Private mBoundRows As List(Of DataRow)
@@ -881,15 +889,19 @@ Namespace FarPoint.Win.Spread
             Return mExpanded.Contains(row)
         End Function
 
-        ''' <summary>Opens or closes a row's child sheet (row -1: every row).</summary>
+        ''' <summary>Opens or closes a row's child sheet (row -1: every row with one); the grid shows an open one under its row.</summary>
         Public Sub ExpandRow(row As Integer, expand As Boolean)
             Dim rowsTo = If(row < 0, Enumerable.Range(0, RowCount), {row})
             For Each r In rowsTo
                 If expand Then
-                    mExpanded.Add(r)
-                    Dim isNew = mChildren Is Nothing OrElse Not mChildren.ContainsKey(r)
                     Dim child = GetChildView(r, 0)
-                    If isNew AndAlso mOwner IsNot Nothing AndAlso child IsNot Nothing Then mOwner.RaiseChildViewCreated(child)
+                    If child Is Nothing Then Continue For
+                    mExpanded.Add(r)
+                    ' the first time it is shown, the grid makes the child sheet's view
+                    If Not child.mViewCreated AndAlso mOwner IsNot Nothing Then
+                        child.mViewCreated = True
+                        mOwner.RaiseChildWorkbookCreated(child)
+                    End If
                 Else
                     mExpanded.Remove(r)
                 End If
@@ -897,7 +909,10 @@ Namespace FarPoint.Win.Spread
             OnChanged()
         End Sub
 
-        ''' <summary>The child sheet of a row: the child rows of the bound DataSet's first relation.</summary>
+        <NonSerialized> Private mViewCreated As Boolean
+
+        ''' <summary>The child sheet of a row, bound to the child rows of the bound DataSet's first relation; a new one raises
+        ''' the grid's ChildViewCreated, where the form sets its columns.</summary>
         Public Function GetChildView(row As Integer, relationIndex As Integer) As SheetView
             If mChildren Is Nothing Then mChildren = New Dictionary(Of Integer, SheetView)
             Dim child As SheetView = Nothing
@@ -908,22 +923,33 @@ Namespace FarPoint.Win.Spread
             Dim parentRows = ds.Tables(0).Rows.Cast(Of DataRow).Where(Function(x) x.RowState <> DataRowState.Deleted).ToList()
             If row < 0 OrElse row >= parentRows.Count Then Return Nothing
             child = New SheetView With {.mParentSheet = Me, .mParentRow = row, .mOwner = mOwner}
-            Dim rows = parentRows(row).GetChildRows(rel)
-            child.ColumnCount = rel.ChildTable.Columns.Count
-            For c = 0 To child.ColumnCount - 1
-                child.mColAxis.Get(c).DataField = rel.ChildTable.Columns(c).ColumnName
-                child.HeaderLabel(AreaKind.ColumnHeader, c) = rel.ChildTable.Columns(c).ColumnName
-            Next
-            child.RowCount = rows.Length
-            For r = 0 To rows.Length - 1
-                For c = 0 To Math.Min(child.ColumnCount, rel.ChildTable.Columns.Count) - 1
-                    Dim o = rows(r)(c)
-                    child.mData.Get(r, c).Value = If(o Is DBNull.Value, Nothing, o)
-                Next
-            Next
+            child.BindRows(rel.ChildTable, parentRows(row).GetChildRows(rel).ToList())
             mChildren(row) = child
+            If mOwner IsNot Nothing Then mOwner.RaiseChildViewCreated(child)
             Return child
         End Function
+
+        ''' <summary>A row's open child sheet (Nothing when the row is closed).</summary>
+        Friend Function ExpandedChild(row As Integer) As SheetView
+            Dim child As SheetView = Nothing
+            If mExpanded.Contains(row) AndAlso mChildren IsNot Nothing Then mChildren.TryGetValue(row, child)
+            Return child
+        End Function
+
+        ''' <summary>Whether a row has child rows to open (the grid shows it a +/- box).</summary>
+        Friend Function HasChildRows(row As Integer) As Boolean
+            Dim ds = TryCast(mDataSource, DataSet)
+            If ds Is Nothing OrElse ds.Relations.Count = 0 OrElse mBoundRows Is Nothing OrElse row < 0 OrElse row >= mBoundRows.Count Then Return False
+            Return mBoundRows(row) IsNot Nothing AndAlso mBoundRows(row).GetChildRows(ds.Relations(0)).Length > 0
+        End Function
+
+        ''' <summary>Whether the sheet's rows have child sheets (a DataSet with a relation is bound).</summary>
+        Friend ReadOnly Property IsHierarchical As Boolean
+            Get
+                Dim ds = TryCast(mDataSource, DataSet)
+                Return ds IsNot Nothing AndAlso ds.Relations.Count > 0
+            End Get
+        End Property
 
         Public Function GetChildSheets() As ArrayList
             If mChildren Is Nothing Then Return New ArrayList()
