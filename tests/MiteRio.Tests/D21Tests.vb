@@ -11,6 +11,7 @@ Imports Xunit
 ''' 1行目の商品コード・発注数量・発注単価を画面のエディタから入れて F5 の処理を呼ぶ（表示が要る：xvfb-run）。
 ''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。会社 0001・担当者 9999 で、
 ''' 仕入先・商品はコード ZT21 で始まる行を作り、その仕入先の発注伝票とともに後で消す。
+''' 明細の受注No の F4（受注明細検索で受注の1行を選ぶ）には受注 992101・992102 を入れて、後で消す。
 ''' </summary>
 <Collection("FK01")>
 Public Class D21Tests
@@ -28,6 +29,9 @@ Public Class D21Tests
         Const C_HDATA As String = "(SELECT HDATA_NO FROM D21_HTU_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT21%')"
         For Each tbl As String In New String() {"D22_HTU_BD", "DR22_HTU_BD_LOG", "DR21_HTU_HD_LOG", "D21_HTU_HD"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND HDATA_NO IN " & C_HDATA, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each tbl As String In New String() {"D07_JYU_BD", "D06_JYU_HD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND JDATA_NO IN (992101, 992102)", 0, New SqlParameter("@kai", C_KAI))
         Next
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT21%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT21%'", 0, New SqlParameter("@kai", C_KAI))
@@ -98,6 +102,86 @@ Public Class D21Tests
         Assert.Equal(250D, CDec(rows(0)("ZEI")))
         Assert.Equal(nouki.ToString("yyyyMMdd"), rows(0)("NOUKI_YMD").ToString.Trim)
         Assert.Contains("発注No[" & rows(0)("HTU_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>
+    ''' 明細の受注No（項目22）で F4：受注明細検索（FRM_FK03_JYU_MEI）が明日付けの受注2件（992102 が先頭）を出し、全て展開で各受注の2行が出る。
+    ''' 先頭の受注の1行目から下へ1行（2行目）移って F5 で選ぶと、その受注No・行No が明細に入り、F5 の更新で発注明細に受注の JDATA_NO・受注No・JMEI_SEQ が書かれる
+    ''' </summary>
+    <Fact>
+    Public Sub F4_JyuNo_ChoosesOrderLine()
+        AddMasters()
+        '受注明細検索は明細シートのスキンを FK01_SetCommonDir の Skin フォルダ（bin/Skin）から読む
+        FK01.gstrSkinDirNm = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(D21Tests).Assembly.Location), "Skin")
+        Dim ymd As String = Date.Today.AddDays(1).ToString("yyyyMMdd")
+        For Each no As Integer In New Integer() {992101, 992102}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, DEN_YMD, TUKA_CD, CNTER) VALUES (@kai, @no, @jyu, 'ZT21T', @ymd, 'JPY', 1)",
+                0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", no), New SqlParameter("@jyu", CStr(no).PadLeft(9)), New SqlParameter("@ymd", ymd))))
+            '行No 1・2 は明細SEQ 3・4
+            For ln As Integer = 1 To 2
+                Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, CNTER) VALUES (@kai, @no, @seq, @ln, @hin, 'Ｚ受注品', @sur, 1)",
+                    0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", no), New SqlParameter("@seq", ln + 2), New SqlParameter("@ln", ln),
+                    New SqlParameter("@hin", C_HIN), New SqlParameter("@sur", 10 * ln))))
+            Next
+        Next
+        Dim lines As Integer() = Nothing
+        Dim jyuNo, jLineNo As String
+        Using f As New FRM_D21_001()
+            f.Show()
+            Application.DoEvents()
+            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+            sir.Text = C_SIR
+            sir.Modified = True
+            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Dim nouki As Ctl_GcColorDate = Ctl(Of Ctl_GcColorDate)(f, "txtNoukiYmd")
+            nouki.Value = Date.Today.AddDays(7)
+            nouki.Modified = True
+            Invoke(f, "txtNoukiYmd_Validated", nouki, EventArgs.Empty)
+            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+            tan.Text = "9999"
+            tan.Modified = True
+            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            EnterCell(f, 3, C_HIN)
+            EnterCell(f, 12, 20D)
+            EnterCell(f, 18, 250D)
+            '受注No のエディタで F4：受注明細検索が開いている間に、全て展開・下へ・F5（選択）
+            Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+            Invoke(f, "ShowEditor", info.Fld(22).Dan, info.Fld(22).Retu, False, False)
+            Dim ed As Control = CType(f.GetType().GetField("m_curEditor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Control)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        Dim dlg As FRM_FK03_JYU_MEI = FK03JyuMei.m_SansyoForm
+                        If dlg Is Nothing OrElse Not dlg.Visible OrElse Not Ctl(Of Button)(dlg, "btnSelect").Enabled Then Return
+                        t.Stop()
+                        Ctl(Of Button)(dlg, "btnAllOpen").PerformClick()
+                        Dim main As SheetView = CType(dlg.GetType().GetProperty("spd1_Main", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(dlg), SheetView)
+                        lines = New Integer() {main.GetChildView(0, 0).RowCount, main.GetChildView(1, 0).RowCount}
+                        Invoke(dlg, "spd1_KeyDown", Ctl(Of FpSpread)(dlg, "spd1"), New KeyEventArgs(Keys.Down))
+                        Invoke(dlg, "FRM_FK03_JYU_MEI_KeyDown", dlg, New KeyEventArgs(Keys.F5))
+                    End Sub
+                t.Start()
+                Invoke(f, "txtEditorStr_Cd_KeyDown", ed, New KeyEventArgs(Keys.F4))
+            End Using
+            FK03JyuMei.EndSansyo()
+            Dim sh As SheetView = CType(f.GetType().GetProperty("spd1_Main", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SheetView)
+            jyuNo = SpdComm.GetCellValue_String(sh, info.Fld(22).Dan, info.Fld(22).Retu).Trim
+            jLineNo = SpdComm.GetCellValue_String(sh, info.Fld(23).Dan, info.Fld(23).Retu).Trim
+            WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+
+        Assert.Equal(New Integer() {2, 2}, lines)
+        Assert.Equal("992102", jyuNo)
+        Assert.Equal("2", jLineNo)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT B.JDATA_NO, B.JYU_NO, B.JMEI_SEQ FROM D21_HTU_HD H INNER JOIN D22_HTU_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.HDATA_NO = H.HDATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd", ds, "D22", New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Dim rows As DataRowCollection = ds.Tables("D22").Rows
+        Assert.Equal(1, rows.Count)
+        Assert.Equal(992102, CInt(rows(0)("JDATA_NO")))
+        Assert.Equal("992102", rows(0)("JYU_NO").ToString.Trim)
+        Assert.Equal(4, CInt(rows(0)("JMEI_SEQ")))
     End Sub
 
 End Class
