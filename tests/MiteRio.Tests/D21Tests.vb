@@ -54,32 +54,35 @@ Public Class D21Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "発注テスト商品"))))
     End Sub
 
+    ''' <summary>画面を出して仕入先を入れて Enter（新規入力、明細の初期行へ）、納期・担当者 9999、1明細目に商品コード（項目3）・発注数量 PI_Sur（項目12）・発注単価 250（項目18）</summary>
+    Private Shared Sub StartOrder(ByVal f As FRM_D21_001, ByVal PI_Nouki As Date, ByVal PI_Sur As Decimal)
+        f.Show()
+        Application.DoEvents()
+        Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+        sir.Text = C_SIR
+        sir.Modified = True
+        Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+        Application.DoEvents()
+        Dim ymd As Ctl_GcColorDate = Ctl(Of Ctl_GcColorDate)(f, "txtNoukiYmd")
+        ymd.Value = PI_Nouki
+        ymd.Modified = True
+        Invoke(f, "txtNoukiYmd_Validated", ymd, EventArgs.Empty)
+        Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+        tan.Text = "9999"
+        tan.Modified = True
+        Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+        EnterCell(f, 3, C_HIN)
+        EnterCell(f, 12, PI_Sur)
+        EnterCell(f, 18, 250D)
+    End Sub
+
     <Fact>
     Public Sub F5_NewOrder_WritesHeaderAndDetail()
         AddMasters()
         Dim nouki As Date = Date.Today.AddDays(7)
         Dim msgs As List(Of String)
         Using f As New FRM_D21_001()
-            f.Show()
-            Application.DoEvents()
-            '仕入先を入れて Enter：新規入力（明細の初期行）へ
-            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
-            sir.Text = C_SIR
-            sir.Modified = True
-            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
-            Application.DoEvents()
-            Dim ymd As Ctl_GcColorDate = Ctl(Of Ctl_GcColorDate)(f, "txtNoukiYmd")
-            ymd.Value = nouki
-            ymd.Modified = True
-            Invoke(f, "txtNoukiYmd_Validated", ymd, EventArgs.Empty)
-            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
-            tan.Text = "9999"
-            tan.Modified = True
-            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
-            '1明細目：商品コード（項目3）・発注数量（項目12）・発注単価（項目18）
-            EnterCell(f, 3, C_HIN)
-            EnterCell(f, 12, 10D)
-            EnterCell(f, 18, 250D)
+            StartOrder(f, nouki, 10D)
             msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
 
@@ -127,24 +130,7 @@ Public Class D21Tests
         Dim lines As Integer() = Nothing
         Dim jyuNo, jLineNo As String
         Using f As New FRM_D21_001()
-            f.Show()
-            Application.DoEvents()
-            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
-            sir.Text = C_SIR
-            sir.Modified = True
-            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
-            Application.DoEvents()
-            Dim nouki As Ctl_GcColorDate = Ctl(Of Ctl_GcColorDate)(f, "txtNoukiYmd")
-            nouki.Value = Date.Today.AddDays(7)
-            nouki.Modified = True
-            Invoke(f, "txtNoukiYmd_Validated", nouki, EventArgs.Empty)
-            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
-            tan.Text = "9999"
-            tan.Modified = True
-            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
-            EnterCell(f, 3, C_HIN)
-            EnterCell(f, 12, 20D)
-            EnterCell(f, 18, 250D)
+            StartOrder(f, Date.Today.AddDays(7), 20D)
             '受注No のエディタで F4：受注明細検索が開いている間に、全て展開・下へ・F5（選択）
             Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
             Invoke(f, "ShowEditor", info.Fld(22).Dan, info.Fld(22).Retu, False, False)

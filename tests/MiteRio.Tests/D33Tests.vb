@@ -175,6 +175,28 @@ Public Class D33Tests
         End Using
     End Sub
 
+    ''' <summary>画面を出して仕入先を入れて Enter、担当者で F4：開いた参照画面（FRM_FK02_002）に PI_Answer で答える</summary>
+    Private Shared Sub TanCdF4(ByVal f As FRM_D33_001, ByVal PI_Answer As Action(Of Form))
+        f.Show()
+        Application.DoEvents()
+        Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+        sir.Text = C_SIR
+        sir.Modified = True
+        Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+        Application.DoEvents()
+        Using t As New Timer With {.Interval = 200}
+            AddHandler t.Tick,
+                Sub()
+                    Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is FRM_FK02_002 AndAlso x.Visible)
+                    If dlg Is Nothing Then Return
+                    t.Stop()
+                    PI_Answer(dlg)
+                End Sub
+            t.Start()
+            Invoke(f, "txtTanCd_KeyDown", Ctl(Of Ctl_GcColorText)(f, "txtTanCd"), New KeyEventArgs(Keys.F4))
+        End Using
+    End Sub
+
     ''' <summary>担当者 F4：参照画面で選んだ担当者（ZT33、部課 0001）のコード・略名・事業所（本社）が入る</summary>
     <Fact>
     Public Sub TanCdF4_ChosenStaffFillsCodeNameAndOffice()
@@ -182,29 +204,13 @@ Public Class D33Tests
         Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, SIYO_KBN) VALUES (@kai, 'ZT33', N'経費テスト担当者', N'経費担当', '0001', 1)",
                                                   0, New SqlParameter("@kai", C_KAI))))
         Using f As New FRM_D33_001()
-            f.Show()
-            Application.DoEvents()
-            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
-            sir.Text = C_SIR
-            sir.Modified = True
-            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
-            Application.DoEvents()
-            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
             '参照画面：ZT33 の行に合わせて「選択」
-            Using t As New Timer With {.Interval = 200}
-                AddHandler t.Tick,
-                    Sub()
-                        Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is FRM_FK02_002 AndAlso x.Visible)
-                        If dlg Is Nothing Then Return
-                        t.Stop()
-                        Dim grd As DataGridView = dlg.Controls.OfType(Of DataGridView).First()
-                        grd.CurrentCell = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).Trim = "ZT33").Cells(0)
-                        dlg.Controls.OfType(Of Panel).First().Controls.OfType(Of Button).First(Function(b) b.Text = "選択").PerformClick()
-                    End Sub
-                t.Start()
-                Invoke(f, "txtTanCd_KeyDown", tan, New KeyEventArgs(Keys.F4))
-            End Using
-            Assert.Equal("ZT33", tan.Text)
+            TanCdF4(f, Sub(dlg)
+                           Dim grd As DataGridView = dlg.Controls.OfType(Of DataGridView).First()
+                           grd.CurrentCell = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).Trim = "ZT33").Cells(0)
+                           dlg.Controls.OfType(Of Panel).First().Controls.OfType(Of Button).First(Function(b) b.Text = "選択").PerformClick()
+                       End Sub)
+            Assert.Equal("ZT33", Ctl(Of Ctl_GcColorText)(f, "txtTanCd").Text)
             Assert.Equal("経費担当", Ctl(Of Label)(f, "lblTanRm").Text)
             Assert.Equal("本社", Ctl(Of Label)(f, "lblJigyouRm").Text)
         End Using
@@ -227,26 +233,11 @@ Public Class D33Tests
                 FK01.gunyKNSK_INIT_JIGYOU = kbn
                 Dim codes As New List(Of String)
                 Using f As New FRM_D33_001()
-                    f.Show()
-                    Application.DoEvents()
-                    Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
-                    sir.Text = C_SIR
-                    sir.Modified = True
-                    Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
-                    Application.DoEvents()
                     '参照画面の担当者コードを読んで閉じる
-                    Using t As New Timer With {.Interval = 200}
-                        AddHandler t.Tick,
-                            Sub()
-                                Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is FRM_FK02_002 AndAlso x.Visible)
-                                If dlg Is Nothing Then Return
-                                t.Stop()
-                                codes.AddRange(dlg.Controls.OfType(Of DataGridView).First().Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value).Trim))
-                                dlg.Close()
-                            End Sub
-                        t.Start()
-                        Invoke(f, "txtTanCd_KeyDown", Ctl(Of Ctl_GcColorText)(f, "txtTanCd"), New KeyEventArgs(Keys.F4))
-                    End Using
+                    TanCdF4(f, Sub(dlg)
+                                   codes.AddRange(dlg.Controls.OfType(Of DataGridView).First().Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value).Trim))
+                                   dlg.Close()
+                               End Sub)
                 End Using
                 Assert.Contains("9999", codes)
                 Assert.Contains("ZT33N", codes)

@@ -8,7 +8,7 @@ Imports Xunit
 
 ''' <summary>
 ''' 039 WebReport公開設定（F93）：公開の一覧で帳簿を2行選び（1行目から2行目までマウスでなぞる）メール再送（F10）すると、
-''' 選んだ帳簿のアカウントへ公開通知メールを1通ずつ送ること。画面は Main と同じく New PublicationSettingsForm で作って表示し、
+''' 選んだ帳簿のアカウントへ公開通知メールを1通ずつ送ること（ZF93B は F92 の更新と同じ InsertWRTokskUser で作り、メール要否を書かないのでメール許可「〇」）。画面は Main と同じく New PublicationSettingsForm で作って表示し、
 ''' 一覧のクリックはスプレッドのマウス操作で行う（表示が要る：xvfb-run）。WebReport の DB は SQL Server の代替の MiteRioWR
 ''' （MSSQL_PORT があればそのポート）、メールはメールの代替の .eml（SMTP_DIR、既定 /tmp/smtp-standin）。
 ''' 会社 0001・担当者 9999。得意先 ZF93・ZF94、WebReport のアカウント ZF93A・ZF93B と帳簿 ZF93A・ZF93B を作り、後で消す。
@@ -83,7 +83,7 @@ Public Class F93Tests
         Dim errMsg As String = ""
         Assert.Equal(0, MDL_FK30_WebReport.ConnectToWebReportDB(errMsg))
         AddLedger("ZF93", "ZF93A", 1)
-        AddLedger("ZF94", "ZF93B", 2)
+        AddLedger("ZF94", "ZF93B", 2, True)
         Dim mailDir As String = If(Environment.GetEnvironmentVariable("SMTP_DIR"), "/tmp/smtp-standin")
         Dim before As New HashSet(Of String)(If(Directory.Exists(mailDir), Directory.GetFiles(mailDir, "*.eml"), New String() {}))
 
@@ -110,6 +110,8 @@ Public Class F93Tests
                 If sh.Cells(r, 18).Text.StartsWith("ZF93") Then rows.Add(r)
             Next
             Assert.Equal(2, rows.Count)
+            'F92 の更新で作ったアカウント（メール要否を書かない）もメール許可「〇」
+            Assert.Equal("〇", sh.Cells(rows.Single(Function(r) sh.Cells(r, 18).Text = "ZF93B"), 17).Text)
 
             DragRows(spd, rows(0), rows(1))
             Ctl(Of CheckBox)(f, "chkMail").Checked = True
@@ -122,43 +124,6 @@ Public Class F93Tests
         Assert.Equal(2, sent.Length)
         Assert.Contains(sent, Function(t) t.Contains("zf93a@localhost"))
         Assert.Contains(sent, Function(t) t.Contains("zf93b@localhost"))
-    End Sub
-
-    ''' <summary>F92 の更新（InsertWRTokskUser、メール要否は書かない）で作ったアカウントの公開中の帳簿は、一覧のメール許可が「〇」で、選んで F10 を押すとそのアカウントへメールが届くこと</summary>
-    <Fact>
-    Public Sub F10_AccountMadeByF92_IsMailNeededAndGetsTheMail()
-        Dim errMsg As String = ""
-        Assert.Equal(0, MDL_FK30_WebReport.ConnectToWebReportDB(errMsg))
-        AddLedger("ZF93", "ZF93C", 3, True)
-        Dim mailDir As String = If(Environment.GetEnvironmentVariable("SMTP_DIR"), "/tmp/smtp-standin")
-        Dim before As New HashSet(Of String)(If(Directory.Exists(mailDir), Directory.GetFiles(mailDir, "*.eml"), New String() {}))
-
-        Using f As New PublicationSettingsForm()
-            f.Show()
-            Application.DoEvents()
-            Dim spd As FpSpread = Ctl(Of FpSpread)(f, "spdMain")
-            Dim bw = CType(f.GetType().GetProperty("bgWorkerHyoji", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
-            Dim wait As Action(Of List(Of String)) =
-                Sub(t)
-                    Dim sw As Stopwatch = Stopwatch.StartNew()
-                    Do
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    Loop While (bw.IsBusy OrElse Not f.Enabled) AndAlso sw.Elapsed.TotalSeconds < 30
-                End Sub
-            Ctl(Of Ctl_ColorRadio)(f, "KokaiKbnPublicRadio").Checked = True
-            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), wait))
-            Dim sh As SheetView = spd.ActiveSheet
-            Dim row As Integer = Enumerable.Range(0, sh.RowCount).Single(Function(r) sh.Cells(r, 18).Text = "ZF93C")
-            Assert.Equal("〇", sh.Cells(row, 17).Text)
-
-            DragRows(spd, row, row)
-            Ctl(Of CheckBox)(f, "chkMail").Checked = True
-            Dim texts As List(Of String) = WithMessages(f, Sub() Invoke(f, "SubF10Syori"), wait)
-            Assert.DoesNotContain(texts, Function(t) t IsNot Nothing AndAlso t.Contains("選択されていません"))
-        End Using
-
-        Assert.Single(Directory.GetFiles(mailDir, "*.eml").Where(Function(p) Not before.Contains(p) AndAlso File.ReadAllText(p).Contains("zf93c@localhost")))
     End Sub
 
 End Class
