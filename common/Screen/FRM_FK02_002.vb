@@ -69,6 +69,8 @@ Public Class FRM_FK02_002
         For i As Integer = 0 To grdList.Columns.Count - 1
             ' コードと名称（先頭の 2 列）だけを見せる
             grdList.Columns(i).Visible = (i < 2)
+            ' 隠した列は Fill の幅を分け合わない（Mono は隠れた列にも幅を割り当てる）
+            If i >= 2 Then grdList.Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
         Next
         If grdList.Columns.Count > 0 Then grdList.Columns(0).HeaderText = "コード"
         If grdList.Columns.Count > 1 Then grdList.Columns(1).HeaderText = "名称"

@@ -197,16 +197,21 @@ Public Class D33Tests
         End Using
     End Sub
 
-    ''' <summary>担当者 F4：参照画面で選んだ担当者（ZT33、部課 0001）のコード・略名・事業所（本社）が入る</summary>
+    ''' <summary>
+    ''' 担当者 F4：参照画面は 20 文字の名前（末尾だけ違う ZT33・ZT33B）を切らずに出し（名称の列がその幅をとる）、
+    ''' 選んだ担当者（ZT33、部課 0001）のコード・略名・事業所（本社）が入る
+    ''' </summary>
     <Fact>
-    Public Sub TanCdF4_ChosenStaffFillsCodeNameAndOffice()
+    Public Sub TanCdF4_ShowsLongNamesInFull_ChosenStaffFillsCodeNameAndOffice()
         AddMasters()
-        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, SIYO_KBN) VALUES (@kai, 'ZT33', N'経費テスト担当者', N'経費担当', '0001', 1)",
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, SIYO_KBN) VALUES (@kai, 'ZT33', N'営業第一部第二課東日本地区担当山田太郎一', N'経費担当', '0001', 1), (@kai, 'ZT33B', N'営業第一部第二課東日本地区担当山田太郎二', N'経費担当', '0001', 1)",
                                                   0, New SqlParameter("@kai", C_KAI))))
+        Dim overflow As New List(Of Integer)
         Using f As New FRM_D33_001()
-            '参照画面：ZT33 の行に合わせて「選択」
+            '参照画面：名前の幅が名称の列を超える分を見て、ZT33 の行に合わせて「選択」
             TanCdF4(f, Sub(dlg)
                            Dim grd As DataGridView = dlg.Controls.OfType(Of DataGridView).First()
+                           overflow.AddRange(grd.Rows.Cast(Of DataGridViewRow).Where(Function(r) CStr(r.Cells(0).Value).StartsWith("ZT33")).Select(Function(r) r.Cells(1).PreferredSize.Width - grd.Columns(1).Width))
                            grd.CurrentCell = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).Trim = "ZT33").Cells(0)
                            dlg.Controls.OfType(Of Panel).First().Controls.OfType(Of Button).First(Function(b) b.Text = "選択").PerformClick()
                        End Sub)
@@ -214,6 +219,8 @@ Public Class D33Tests
             Assert.Equal("経費担当", Ctl(Of Label)(f, "lblTanRm").Text)
             Assert.Equal("本社", Ctl(Of Label)(f, "lblJigyouRm").Text)
         End Using
+        Assert.Equal(2, overflow.Count)
+        Assert.All(overflow, Sub(px) Assert.True(px <= 0, px & " px cut off"))
     End Sub
 
     ''' <summary>
