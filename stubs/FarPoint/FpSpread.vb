@@ -1032,6 +1032,10 @@ Namespace FarPoint.Win.Spread
                 Case Keys.F2 : StartEdit(Nothing)
                 Case Keys.Space
                     If editing Then Return
+                    If sh.OperationMode = OperationMode.MultiSelect Then
+                        If sh.Sel.IsSelected(r, c) Then sh.Sel.RemoveRow(r) Else sh.Sel.AddSelection(r, -1, 1, -1)
+                        RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(View, New CellRange(r, -1, 1, -1)))
+                    End If
                     If TypeOf sh.Area(AreaKind.Data).Resolve(r, c).CellType Is CheckBoxCellType Then ToggleCheck(sh, r, c)
                     If TypeOf sh.Area(AreaKind.Data).Resolve(r, c).CellType Is ButtonCellType AndAlso CanEdit(sh, r, c, False) Then
                         RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(View, Nothing, r, c))
@@ -1106,11 +1110,18 @@ Namespace FarPoint.Win.Spread
 
         Private Sub MoveTo(sh As SheetView, r As Integer, c As Integer)
             If MoveActiveCell(r, c) Then
-                If sh.OperationMode = OperationMode.RowMode OrElse sh.OperationMode = OperationMode.SingleSelect Then
-                    sh.Sel.SetSelection(r, -1, 1, -1)
-                Else
-                    sh.Sel.ClearSelection()
-                End If
+                Select Case sh.OperationMode
+                    Case OperationMode.RowMode, OperationMode.SingleSelect
+                        sh.Sel.SetSelection(r, -1, 1, -1)
+                    Case OperationMode.ExtendedSelect
+                        ' the keys select the row moved to, as a click does
+                        sh.Sel.SetSelection(r, -1, 1, -1)
+                        RaiseEvent SelectionChanged(Me, New SelectionChangedEventArgs(View, New CellRange(r, -1, 1, -1)))
+                    Case OperationMode.MultiSelect
+                        ' the keys move without changing the chosen rows; Space chooses or lets go the active row
+                    Case Else
+                        sh.Sel.ClearSelection()
+                End Select
                 ShowActive(VerticalPosition.Nearest, HorizontalPosition.Nearest, True)
                 Invalidate()
             End If

@@ -64,6 +64,18 @@ Namespace FarPoint.Win.Spread.Model
             AddSelection(row, column, rowCount, columnCount)
         End Sub
 
+        ''' <summary>Takes a row out of the row ranges that hold it; a range over it is split in two, in its place.</summary>
+        Friend Sub RemoveRow(row As Integer)
+            For i = Ranges.Count - 1 To 0 Step -1
+                Dim x = Ranges(i)
+                If x.Row < 0 OrElse row < x.Row OrElse row >= x.Row + x.RowCount Then Continue For
+                Ranges.RemoveAt(i)
+                If row < x.Row + x.RowCount - 1 Then Ranges.Insert(i, New CellRange(row + 1, x.Column, x.Row + x.RowCount - 1 - row, x.ColumnCount))
+                If x.Row < row Then Ranges.Insert(i, New CellRange(x.Row, x.Column, row - x.Row, x.ColumnCount))
+            Next
+            If Changed IsNot Nothing Then Changed()
+        End Sub
+
         Friend Function IsSelected(row As Integer, column As Integer) As Boolean
             Return Ranges.Any(Function(x) x.Contains(row, column))
         End Function

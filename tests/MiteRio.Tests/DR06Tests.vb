@@ -8,6 +8,7 @@ Imports Xunit
 ''' 042 受注参照（DR06）：呼出し元と同じくデータNo を起動引数にして開くと、その受注（ヘッダと明細）をすぐ出し、
 ''' 履歴表示では変更前のログと今の受注を版として出して前の版へ移れること。メモ・Ship Via・船名のボタンはその受注の文を出すこと。無いデータNo なら断ること。
 ''' メニューから（データNo なし）開くと受注No の入力を待ち、入れた受注の履歴を出して最初の版へ移れること。
+''' 受注の参照画面を複数選択で開くと、下矢印は選択を変えずに動き、Space が行を外すこと（issue 50）。
 ''' 画面は Main と同じく起動引数を入れて New FRM_DR06_001 で作って表示する（表示が要る：xvfb-run）。受注の検索画面は開かない。
 ''' 会社 0001 に受注（データNo・受注No 990642）とその変更前のログを作り、後で消す。
 ''' </summary>
@@ -24,7 +25,7 @@ Public Class DR06Tests
 
     Protected Overrides Sub Cleanup()
         For Each tbl As String In New String() {"D06_JYU_HD", "D07_JYU_BD", "DR06_JYU_HD_LOG", "DR07_JYU_BD_LOG"}
-            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND JDATA_NO = 990642", 0, New SqlParameter("@kai", C_KAI))
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND JDATA_NO BETWEEN 990642 AND 990644", 0, New SqlParameter("@kai", C_KAI))
         Next
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
@@ -135,6 +136,53 @@ Public Class DR06Tests
     Public Sub QuickDisplay_RefusesADataNoWithoutOrder()
         Dim msgs As List(Of String) = Open(990642, Sub(f) Exit Sub)
         Assert.Contains(msgs, Function(m) m.StartsWith("指定された受注伝票は存在しません。"))
+    End Sub
+
+    ''' <summary>
+    ''' 受注の参照画面（FK03Jyu.ShowSansyo）を複数選択で開き、得意先 ZT42M で検索すると（3受注が全て選ばれる）、下矢印は選択を変えずに
+    ''' 2行目へ移り、Space がその行を外し、「選択」で残る1行目と3行目の受注が返ること（Spread の MultiSelect のキー）
+    ''' </summary>
+    <Fact>
+    Public Sub JyuLookupMultiSelect_DownThenSpace_LetsTheSecondOrderGo()
+        For Each no As Integer In {990642, 990643, 990644}
+            For Each sql As String In New String() {
+                    "INSERT INTO D06_JYU_HD (KAISYA_CD, JDATA_NO, JYU_NO, TOKSK_CD, TOKSK_NM1, DEN_YMD, TUKA_CD, TAN_CD, CNTER, INPMAN, TRK_YMD, MNT_YMD, CHG_YMD) VALUES (@kai, @no, CAST(@no AS VARCHAR(9)), 'ZT42M', N'Ｚ受注先', @ymd, 'JPY', '9999', 0, '9999', GETDATE(), GETDATE(), GETDATE())",
+                    "INSERT INTO D07_JYU_BD (KAISYA_CD, JDATA_NO, JMEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, KIN, CNTER) VALUES (@kai, @no, 1, 1, 'ZT42H', N'Ｚ受注品', 1, 500, 500, 0)"}
+                Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@no", no), New SqlParameter("@ymd", Now.ToString("yyyyMMdd"))))
+            Next
+        Next
+        Dim chosen As New List(Of FK03Jyu.gtypFK03Jyu)
+        Dim ret As Integer
+        Dim searched As Boolean = False
+        FK03Jyu.EndSansyo()
+        Using owner As New Form(), t As New Timer With {.Interval = 200}
+            owner.Show()
+            AddHandler t.Tick,
+                Sub()
+                    '検索の間、参照画面は使用不可
+                    Dim dlg As FRM_FK03_JYU = FK03Jyu.m_SansyoForm
+                    If dlg Is Nothing OrElse Not dlg.Visible OrElse Not dlg.Enabled Then Return
+                    If Not searched Then
+                        searched = True
+                        Ctl(Of Control)(dlg, "txtTokskCd").Text = "ZT42M"
+                        Invoke(dlg, "FRM_FK03_JYU_KeyDown", dlg, New KeyEventArgs(Keys.F1))
+                        Return
+                    End If
+                    t.Stop()
+                    Dim spd As FpSpread = Ctl(Of FpSpread)(dlg, "spd1")
+                    For Each k As Keys In {Keys.Down, Keys.Space}
+                        GetType(FpSpread).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(spd, New Object() {New KeyEventArgs(k)})
+                    Next
+                    Ctl(Of Button)(dlg, "btnSelect").PerformClick()
+                    '選ばれた行が無ければ参照画面は開いたまま：閉じる
+                    If dlg.Visible Then Ctl(Of Button)(dlg, "btnCancel").PerformClick()
+                End Sub
+            t.Start()
+            ret = FK03Jyu.ShowSansyo(owner, chosen, FK03Jyu.genmFK03InitialCond_SyukkaFl.Any, True)
+        End Using
+        FK03Jyu.EndSansyo()
+        Assert.Equal(0, ret)
+        Assert.Equal({990642, 990644}, chosen.Select(Function(j) j.JDATA_NO).OrderBy(Function(n) n))
     End Sub
 
 End Class
