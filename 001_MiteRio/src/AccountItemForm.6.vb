@@ -678,7 +678,7 @@ Partial Public Class AccountItemForm
         Const THIS_PROC_NAME As String = "bgwKick_DoWork"
 
         Dim wErrMsg As String = ""
-        Dim proc As System.Diagnostics.Process
+        Dim proc As System.Diagnostics.Process = Nothing
 
         Try
             Dim wCmdLine As String = m_BgKick.ExeCmdLine
@@ -704,6 +704,7 @@ Partial Public Class AccountItemForm
                 & New System.Diagnostics.StackTrace().GetFrame(0).GetMethod().Name
 
         Finally
+            If proc IsNot Nothing Then proc.Dispose()
             If wErrMsg <> "" Then
                 If m_BgKick.ErrMsg <> "" Then
                     m_BgKick.ErrMsg &= vbCrLf & vbCrLf
