@@ -275,7 +275,7 @@ Partial Public Class JournalEntryForm
             Dim spnBunKmkType As enmBunKmkType = enmBunKmkType.None
 
             ' Codes not listed here leave both values at None.
-            Select Case VoucherCategories(g_nDenBnrIdx).AccountItems(g_nKmkLstIdx).DENKU_CD
+            Select Case VoucherCategories(g_nDenBnrIdx).AccountItems(g_nKmkLstIdx).DENKU_CD.Trim
 
                 Case "610", "680", "61W", "61X"
 
