@@ -421,7 +421,11 @@ Public Class CLS_M65_Tuka
         ' WHERE TU.TUKA_CD = '01' AND TU.CNTER = 3 AND TU.KAISYA_CD = '...'.
         strSQL &= " TU.KAISYA_CD = '" & FncSqlEsc(FK01.gstrKaiCd) & "' "
 
-        strSQL &= "ORDER BY TU.TUKA_CD ASC "
+        If (Me.m_Joken.Junjo = 1) Then
+            strSQL &= "ORDER BY TU.TUKA_NM ASC, TU.TUKA_CD ASC "
+        Else
+            strSQL &= "ORDER BY TU.TUKA_CD ASC "
+        End If
 
         Return strSQL
 
