@@ -1005,7 +1005,7 @@ Public Class FRM_M65_001
 
                 'スタイル設定
                 .Cells(WK_AddRowNo, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
-                .Cells(WK_AddRowNo, enmCol.DelBtn, WK_AddRowNo, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
+                .Cells(WK_AddRowNo, enmCol.Cd, WK_AddRowNo, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 .Cells(WK_AddRowNo, enmCol.TankaKeta).StyleName = C_STYLENAME_INTEGER
                 .Cells(WK_AddRowNo, enmCol.KinKeta).StyleName = C_STYLENAME_INTEGER
                 .Cells(WK_AddRowNo, enmCol.Cnter).StyleName = C_STYLENAME_INTEGER
@@ -1913,6 +1913,7 @@ Public Class FRM_M65_001
 
         'エクセルファイル出力
         Dim WK_Ds As DataSet = Nothing
+        Dim xlsFile As ExcelPackage = Nothing
         Dim iRecCnt As Integer
 
         Dim WK_Ret As Integer = -255     'メソッドの戻り値
@@ -1937,7 +1938,6 @@ Public Class FRM_M65_001
 
             'エクセル作成
             Dim typFileInfo As FileInfo = New FileInfo(PI_FileNm)
-            Dim xlsFile As ExcelPackage
             ' EPPlus opens an existing file instead of creating a new one, so any file at the path
             ' is removed first to start from an empty workbook.
             If typFileInfo.Exists = True Then
@@ -2025,6 +2025,10 @@ Public Class FRM_M65_001
             If WK_Ds Is Nothing = False Then
                 WK_Ds.Dispose()
                 WK_Ds = Nothing
+            End If
+            If xlsFile Is Nothing = False Then
+                xlsFile.Dispose()
+                xlsFile = Nothing
             End If
         End Try
 
