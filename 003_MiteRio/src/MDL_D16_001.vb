@@ -655,6 +655,7 @@ Module MDL_D16_001
                             If drRow("KAZEI_RM") Is DBNull.Value Then
                                 PO_ErrMsg = "消込対象となる売上伝票の中に課税区分が空白の明細があるため" & vbCrLf & _
                                             "消込処理を行えません"
+                                Exit Try
                             Else
                                 .KAZEI_RM = CStr(drRow("KAZEI_RM")).Trim             '課税区分
                             End If
@@ -995,6 +996,8 @@ Module MDL_D16_001
             Else
                 If PI_ReadJoken.KesiKbn_All Then
                     sbSQL.AppendLine(" UD.KESI_KBN = " & CStr(genmKesiKbn.All) & " ")
+                Else
+                    sbSQL.AppendLine(" 1 = 0 ")
                 End If
             End If
         End If
