@@ -426,7 +426,7 @@ Public Class FRM_DL41_001
             End If
 
             '－＝新処理画面 start＝－
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
