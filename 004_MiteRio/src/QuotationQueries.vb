@@ -76,6 +76,7 @@ Partial Module QuotationQueries
             Me.InjiHinCd = True
             Me.InjiHinNm2 = True
             Me.SurInjiDecZero = enmInjiDecimalZero.Nasi
+            Me.JurInjiDecZero = enmInjiDecimalZero.Nasi
             Me.TankaInjiDecZero = enmInjiDecimalZero.Nasi
             ' This must come after the defaults above, so that a stored shared setting replaces
             ' the default in m_Joken. A setting that is missing or cannot be read keeps the
