@@ -156,10 +156,10 @@ Module BudgetQueries
 
             SQLtxt.AppendLine("SELECT")
             ' PI_Tuki becomes part of a column name, so "4" selects TUKI_YSN_4. It must be a month
-            ' number for which such a column exists. The sum is multiplied by 100 here, while
-            ' ToMonth_Uri_Mokukin and ToMonth_Uri_Mokuarari multiply by 1000. A stored 250
-            ' therefore becomes 25,000 here and 250,000 there.
-            SQLtxt.AppendLine("SUM(TUKI_YSN_" & PI_Tuki & ") * 100 AS MOKUKIN")
+            ' number for which such a column exists. The sum is multiplied by 1000 here, as in
+            ' ToMonth_Uri_Mokukin and ToMonth_Uri_Mokuarari. A stored 250
+            ' therefore becomes 250,000 here and there.
+            SQLtxt.AppendLine("SUM(TUKI_YSN_" & PI_Tuki & ") * 1000 AS MOKUKIN")
             SQLtxt.AppendLine("FROM ")
 
             ' Each branch writes its own WHERE and GROUP BY. The statement is complete only when
