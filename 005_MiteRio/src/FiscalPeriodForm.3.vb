@@ -27,10 +27,10 @@ Partial Public Class FiscalPeriodForm
             strToYmd = Com06.Com06_99toDD(FK01.gstrSetlYmd)
             ' Wfd starts at the fiscal year-end date just worked out into gstrSetlYmd.
             Dim Wfd As Date = Com06.Com06_ToDate(Com06.Com06_99toDD(FK01.gstrSetlYmd), Com06.DATESTR_TYPE.YMD)
-            ' Going back a year and forward a day turns the year-end date into the year-start
-            ' date, e.g. 20240331 to 20230331 to 20230401.
+            ' Going forward a day and back a year turns the year-end date into the year-start
+            ' date, e.g. 20240331 to 20240401 to 20230401.
+            Wfd = DateAdd(DateInterval.Day, 1, Wfd)   ' 決算日の翌日にするため一日足す
             Wfd = DateAdd(DateInterval.Year, -1, Wfd) ' 一年減らすことで年度開始年月日を取得
-            Wfd = DateAdd(DateInterval.Day, 1, Wfd)   ' 年度開始日の場合は年度開始日の一日前になるので一日足す
             ' The invariant format keeps the year Gregorian whatever the user's culture. It is
             ' taken here because Wfd is stepped forward month by month for the labels below.
             strFromYmd = Wfd.ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
