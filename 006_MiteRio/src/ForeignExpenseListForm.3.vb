@@ -773,10 +773,12 @@ ExitRtn:
             End If
 
             '対象PGの起動
-            If Process.Start(m_exePath_SirInp, strCmdLine) Is Nothing Then
+            Dim prcSirInp As Process = Process.Start(m_exePath_SirInp, strCmdLine)
+            If prcSirInp Is Nothing Then
                 strMSG = "プログラムの起動に失敗しました。" & vbCrLf & strMSG
                 GoTo ExitRtn
             End If
+            prcSirInp.Dispose()
 
             '対象プログラムが起動するまでロック
             intWait = 0
