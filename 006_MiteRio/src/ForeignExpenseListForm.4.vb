@@ -132,7 +132,7 @@ Partial Public Class ForeignExpenseListForm
                              ", 仕入先コード: " & m_Joken.SirskCd & _
                              ", 商品コード: " & m_Joken.HinCdFr & " ～ " & m_Joken.HinCdTo & _
                              ", 配賦: " & If(m_Joken.chkHaifu_Sumi, "配賦済", "") & _
-                             If(m_Joken.chkHaifu_Sumi, "　未配布", ""))
+                             If(m_Joken.chkHaifu_Mi, "　未配布", ""))
 
             'デザインファイルチェック
             If Com05_CheckFileExist(gstrXlsDirNm & "\" & m_ExcelTemplateNm, False) <> 0 Then
@@ -205,7 +205,7 @@ Partial Public Class ForeignExpenseListForm
                              ", 仕入先コード: " & m_Joken.SirskCd & _
                              ", 商品コード: " & m_Joken.HinCdFr & " ～ " & m_Joken.HinCdTo & _
                              ", 配賦: " & If(m_Joken.chkHaifu_Sumi, "配賦済", "") & _
-                                          If(m_Joken.chkHaifu_Sumi, "　未配布", ""))
+                                          If(m_Joken.chkHaifu_Mi, "　未配布", ""))
 
 
             '条件
