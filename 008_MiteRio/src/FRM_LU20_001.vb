@@ -426,12 +426,13 @@ Public Class FRM_LU20_001
             '抽出データが無ければここで処理終了
             If m_ds.Tables.Count < 1 Then
                 ' With no tables at all the search ends here with the zero-result message, and
-                ' Hyoji is not entered.
+                ' the screen returns to Init, which disables print and Excel.
+                Call SubChangeMode(MyMode.Init)
                 strMSG = "集計結果は０件でした。"
                 Exit Try
             End If
-            ' Only table 0 is tested for rows. When it is empty the grid is not refilled, yet
-            ' Hyoji is still entered below, which shows spdMain and enables print and Excel.
+            ' Only table 0 is tested for rows. When it is empty the grid is not refilled; the
+            ' screen returns to Init, which disables print and Excel, and the zero-result message is shown.
             If m_ds.Tables(0).Rows.Count <> 0 Then
 
                 m_frmSyori.SetBarValue(1, 0, 0)
@@ -451,6 +452,10 @@ Public Class FRM_LU20_001
                 spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
                 spdMain.ActiveSheet.SetActiveCell(0, 0)                             'セルにフォーカス移動
                 spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Bottom, FarPoint.Win.Spread.HorizontalPosition.Right)
+            Else
+                Call SubChangeMode(MyMode.Init)
+                strMSG = "集計結果は０件でした。"
+                Exit Try
             End If
 
             '一覧表示画面を最前面に
@@ -871,18 +876,21 @@ Public Class FRM_LU20_001
 
             Dim frmPreview As FRM_COM01_Preview
             frmPreview = New FRM_COM01_Preview("回収予定表", FK01.gstrMyTmpDirNm & "\" & "回収予定表", strPrinterNm)
-            ' GetDocument finds the report by the title given to Report.Start in PrintData; keep
-            ' the two strings equal.
-            frmPreview.SetDocument(XlsxReport1.GetDocument("回収予定表"))
+            Try
+                ' GetDocument finds the report by the title given to Report.Start in PrintData; keep
+                ' the two strings equal.
+                frmPreview.SetDocument(XlsxReport1.GetDocument("回収予定表"))
 
-            'プレビュー画面表示（モードレスとモーダルの2種類有り）
-            If chkPreview.Checked = True Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-            frmPreview.Dispose()
-            frmPreview = Nothing
+                'プレビュー画面表示（モードレスとモーダルの2種類有り）
+                If chkPreview.Checked = True Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End Try
 
         Catch ex As Exception
             Dim objStackTrace As New System.Diagnostics.StackTrace()
