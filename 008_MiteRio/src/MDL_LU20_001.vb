@@ -65,7 +65,7 @@ Module MDL_LU20_001
                         strGRP_CD = CStr(PO_ds.Tables(0).Rows(I).Item("GRP_CD"))
                         ' GRP_RM becomes the table name, which later appears in the subtotal
                         ' label.
-                        strGRP_RM = CStr(PO_ds.Tables(0).Rows(I).Item("GRP_RM"))
+                        strGRP_RM = PO_ds.Tables(0).Rows(I).Item("GRP_RM").ToString
 
                         While strGRP_CD = CStr(PO_ds.Tables(0).Rows(I).Item("GRP_CD"))
                             'グループテーブルにデータテーブルの行をインポート
@@ -78,6 +78,9 @@ Module MDL_LU20_001
                         End While
 
                         'グループテーブルに名称（GRP_RM）を追加
+                        If strGRP_RM <> "" AndAlso PO_ds.Tables.Contains(strGRP_RM) Then
+                            strGRP_RM = strGRP_RM & "(" & strGRP_CD & ")"
+                        End If
                         dtGrpTbl.TableName = strGRP_RM
 
                         'グループテーブルをデータセット末尾に追加
@@ -125,7 +128,7 @@ Module MDL_LU20_001
                     ' Values are positional and must follow the SELECT column order of SubMakeSql:
                     ' GRP_CD, GRP_RM, KAISYU_YMD1, SEQSK_CD (here the label), SEQSK_RM,
                     ' KAISYU_YMD2, the seven amounts, then SIME_YMD.
-                    dsTbl.Rows.Add(CStr(dsTbl.Rows(0).Item("GRP_CD")), CStr(dsTbl.Rows(0).Item("GRP_RM")), "", "＊" & dsTbl.TableName & "計＊", _
+                    dsTbl.Rows.Add(CStr(dsTbl.Rows(0).Item("GRP_CD")), dsTbl.Rows(0).Item("GRP_RM").ToString, "", "＊" & dsTbl.TableName & "計＊", _
                         "", "", grpingCol(genmKinCol.All), grpingCol(genmKinCol.Furikomi), grpingCol(genmKinCol.Genkin) _
                         , grpingCol(genmKinCol.Tegata), grpingCol(genmKinCol.Kogitte), grpingCol(genmKinCol.Koufuri), grpingCol(genmKinCol.Sonota), "")
                 End If
@@ -175,7 +178,7 @@ Module MDL_LU20_001
                     ' The total row goes only into the last table, after its subtotal, and takes
                     ' its group code and name from that table's first row.
                     If I = PO_ds.Tables.Count - 1 Then
-                        dsTbl.Rows.Add(CStr(dsTbl.Rows(0).Item("GRP_CD")), CStr(dsTbl.Rows(0).Item("GRP_RM")), "", "＊" & gstrKaiRyk & "計＊", _
+                        dsTbl.Rows.Add(CStr(dsTbl.Rows(0).Item("GRP_CD")), dsTbl.Rows(0).Item("GRP_RM").ToString, "", "＊" & gstrKaiRyk & "計＊", _
                         "", "", grpingCol(genmKinCol.All), grpingCol(genmKinCol.Furikomi), grpingCol(genmKinCol.Genkin), _
                          grpingCol(genmKinCol.Tegata), grpingCol(genmKinCol.Kogitte), grpingCol(genmKinCol.Koufuri), grpingCol(genmKinCol.Sonota), "")
                     End If
