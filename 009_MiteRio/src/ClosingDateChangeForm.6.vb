@@ -628,11 +628,11 @@ atode:
                 End If
 
                 ' A settlement date replaces the result only when it lies strictly between that
-                ' result and PI_KonSimeYmd. When both qualify the year-end date is taken and the
-                ' interim date is not examined.
+                ' result and PI_KonSimeYmd. When both qualify the later of the two is taken.
                 If strHonketYmd.Trim() <> "" AndAlso PO_PreSimeYmd < strHonketYmd AndAlso strHonketYmd < PI_KonSimeYmd Then
                     PO_PreSimeYmd = strHonketYmd
-                ElseIf strChuketYmd.Trim() <> "" AndAlso PO_PreSimeYmd < strChuketYmd AndAlso strChuketYmd < PI_KonSimeYmd Then
+                End If
+                If strChuketYmd.Trim() <> "" AndAlso PO_PreSimeYmd < strChuketYmd AndAlso strChuketYmd < PI_KonSimeYmd Then
                     PO_PreSimeYmd = strChuketYmd
                 End If
             End If
