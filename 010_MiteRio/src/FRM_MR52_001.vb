@@ -653,7 +653,7 @@ PROC_EXIT:
             ' comparison must be kept in step.
             If lblLogFl.Text = "変更" Then
                 ' When no Sub row has CNTER equal to NEW_CNTER, dRowSub stays Nothing and the
-                ' After column is not rewritten for this record.
+                ' After column is cleared for this record.
                 Dim aRowSub() As DataRow = m_dtSub.Select("CNTER = " & CInt(dRowMain("NEW_CNTER")))
                 If aRowSub.Length > 0 Then
                     dRowSub = aRowSub(0)
@@ -724,6 +724,10 @@ PROC_EXIT:
                         spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
                         spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                     End If
+                Else
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).Text = ""
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).BackColor = Color.White
+                    spd1_Sheet1.Cells(i, enmCol.AftVal).ForeColor = Color.Black
                 End If
                 If dRowSubPrev IsNot Nothing Then
                     ' A Before value that differs from the baseline is shown blue on LightCyan,
@@ -745,9 +749,9 @@ PROC_EXIT:
             ' m_rowIdx is zero based, hence the +1. With m_rowIdx 4 and 12 rows the result is "
             ' 5/ 12". Width 3 keeps the label aligned up to 999 records.
             lblCounter.Text = String.Format("{0,3}", m_rowIdx + 1) & "/" & String.Format("{0,3}", m_dtMain.Rows.Count)
-            ' When LOG_FL is 1, the person and time are read from dRowSub, so dRowSub must have
-            ' been found above or this line throws into the Catch.
-            If CInt(dRowMain("LOG_FL")) = 1 Then
+            ' When LOG_FL is 1 and dRowSub was found above, the person and time are read from
+            ' dRowSub; otherwise they are read from dRowMain.
+            If CInt(dRowMain("LOG_FL")) = 1 AndAlso dRowSub IsNot Nothing Then
                 lblInpman.Text = dRowSub("INP_NM").ToString
                 ' InvariantInfo keeps "/" and ":" as separators whatever the user's culture is.
                 txtUpdTime.Text = CType(dRowSub("MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss", Globalization.DateTimeFormatInfo.InvariantInfo)
