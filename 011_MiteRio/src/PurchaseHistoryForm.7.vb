@@ -163,6 +163,7 @@ Partial Public Class PurchaseHistoryForm
             ' return 0.
             If PI_OneHd1.DEN_YMD <> PI_OneHd2.DEN_YMD Then Exit Try
             If PI_OneHd1.TIKU_CD <> PI_OneHd2.TIKU_CD Then Exit Try
+            If PI_OneHd1.SIRSK_CD <> PI_OneHd2.SIRSK_CD Then Exit Try
             If PI_OneHd1.SIRSK_NM1 <> PI_OneHd2.SIRSK_NM1 Then Exit Try
             If PI_OneHd1.SIRSK_NM2 <> PI_OneHd2.SIRSK_NM2 Then Exit Try
             If PI_OneHd1.GOTANTOU <> PI_OneHd2.GOTANTOU Then Exit Try
