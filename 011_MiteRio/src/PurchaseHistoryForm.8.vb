@@ -195,9 +195,9 @@ Partial Public Class PurchaseHistoryForm
                     ' 伝票No
                     typFK05Data.Fld_2 = PI_DataLst(nIdx).DEN_NO
                     typFK05Data.Fld_3 = PI_DataLst(nIdx).DEN_YMD
-                    ' 伝票Noが８桁の場合、スラッシュ付きの日付形式にする
-                    If (typFK05Data.Fld_2.Length = 8) Then
-                        typFK05Data.Fld_2 = Com06.ToYMDFormat(typFK05Data.Fld_2, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
+                    ' 仕入日が８桁の場合、スラッシュ付きの日付形式にする
+                    If (typFK05Data.Fld_3.Length = 8) Then
+                        typFK05Data.Fld_3 = Com06.ToYMDFormat(typFK05Data.Fld_3, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
 
                     ' 計上
