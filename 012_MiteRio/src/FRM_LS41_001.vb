@@ -851,7 +851,7 @@ Public Class FRM_LS41_001
                 Me.ActiveControl = Me.txtKikanTo
                 ErrMessage = "期間の範囲指定が不正です"
 
-            ElseIf Me.cboTyohyo.SelectedIndex = 1 AndAlso Me.txtKikanTo.Number > Me.txtKikanFr.Number + 20000000000 Then
+            ElseIf Me.cboTyohyo.SelectedIndex = 1 AndAlso Me.txtKikanTo.Number >= Me.txtKikanFr.Number + 20000000000 Then
                 Me.ActiveControl = Me.txtKikanTo
                 ErrMessage = "期間の範囲は２年以内を指定してください"
 
@@ -1785,6 +1785,7 @@ Public Class FRM_LS41_001
         ' Fills the ranking format sheet from row 8, saves it under the chosen name and opens the
         ' file.
         Dim intRowCnt_Juni As Integer
+        Dim pck As OfficeOpenXml.ExcelPackage = Nothing
 
         MakeExcelDirect_Juni = -255
 
@@ -1806,7 +1807,7 @@ Public Class FRM_LS41_001
             m_frmSyori.SetBarValue(PI_ds.Tables(0).Rows.Count - 1, 0, 0)
 
             Dim filFmt As New System.IO.FileInfo(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
-            Dim pck As New OfficeOpenXml.ExcelPackage(filFmt)
+            pck = New OfficeOpenXml.ExcelPackage(filFmt)
 
             Dim intShtIdx As Integer = 1
             ' Deleting a sheet moves the next one into the same index, so the index advances only
@@ -1946,6 +1947,11 @@ Public Class FRM_LS41_001
 
         Finally
 
+            If pck IsNot Nothing Then
+                pck.Dispose()
+                pck = Nothing
+            End If
+
             '画面閉じる
             Try
                 If m_frmSyori IsNot Nothing Then
@@ -1985,6 +1991,8 @@ Public Class FRM_LS41_001
 
         Dim intColEnd As Integer
 
+        Dim pck As OfficeOpenXml.ExcelPackage = Nothing
+
         Try
 
             'エラーメッセージの初期化
@@ -2004,7 +2012,7 @@ Public Class FRM_LS41_001
             m_frmSyori.SetBarValue(PI_ds.Tables.Count - 1, 0, 0)
 
             Dim filFmt As New System.IO.FileInfo(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
-            Dim pck As New OfficeOpenXml.ExcelPackage(filFmt)
+            pck = New OfficeOpenXml.ExcelPackage(filFmt)
 
             Dim intShtIdx As Integer = 1
             ' Same rule as the ranking export: the index advances only past the kept sheet,
@@ -2197,6 +2205,11 @@ Public Class FRM_LS41_001
                         & stErr.GetFrame(0).GetMethod.Name
 
         Finally
+            If pck IsNot Nothing Then
+                pck.Dispose()
+                pck = Nothing
+            End If
+
             'プログレスバーを閉じる
             Try
                 If m_frmSyori IsNot Nothing Then
