@@ -151,6 +151,7 @@ Module MDL_LS41_002
 
                 '構成比
                 If 0 = CDec(lf_Goukei) Then
+                    lf_tmp = 0
                     PO_dt.Rows(i).Item("KOUSEIHI") = ""
                 Else
                     ' A value of 250 out of a 1,000 total gives 25.0%.
