@@ -132,7 +132,7 @@ Module MDL_LS41_003
                 Next i
 
                 '全社を削除
-                PO_ds.Tables.RemoveAt(0)
+                If PO_ds.Tables.Count > 1 Then PO_ds.Tables.RemoveAt(0)
 
             End If
 
@@ -530,7 +530,7 @@ Ext:
 
                 Case SuiiSortType.SirTan
                     bufSQL_Union.AppendLine(" M.EIG_TNT_CD AS BNR_CD, ")
-                    bufSQL_Union.AppendLine(" BNR.TAN_RM AS BNR_NM, ")
+                    bufSQL_Union.AppendLine(" IsNull(BNR.TAN_RM, '" & ChrW(&H3000) & "') AS BNR_NM, ")
 
                 Case Else
                     bufSQL_Union.AppendLine(" '' AS BNR_CD, ")
