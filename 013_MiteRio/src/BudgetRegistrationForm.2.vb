@@ -262,7 +262,10 @@ Partial Public Class BudgetRegistrationForm
             e.Result = -255
 
             Dim L_iRtn As Integer = -255
+            Dim L_bToksk As Boolean = False
+            Dim L_bTanto As Boolean = False
 
+            Me.Invoke(New MethodInvoker(Sub()
             With m_clsYsn.m_Joken
                 .Initialize()
 
@@ -289,11 +292,14 @@ Partial Public Class BudgetRegistrationForm
                 .yosanJigyouCd = CStr(cboJigyo_Yosan.SelectedItem.Tag).Trim()
 
             End With
+                                            L_bToksk = radYosanToksk.Checked
+                                            L_bTanto = radYosanTanto.Checked
+                                        End Sub))
 
-            If radYosanToksk.Checked Then
+            If L_bToksk Then
                 m_clsYsn.m_Joken.Taisyo = BudgetMaster.enmYsnType.toksk
                 L_iRtn = m_clsYsn.GetYsn(m_ysnData, L_sErrMsg)
-            ElseIf radYosanTanto.Checked Then
+            ElseIf L_bTanto Then
                 m_clsYsn.m_Joken.Taisyo = BudgetMaster.enmYsnType.tanto
                 L_iRtn = m_clsYsn.GetYsn(m_ysnData, L_sErrMsg)
             Else
