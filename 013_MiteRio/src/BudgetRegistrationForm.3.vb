@@ -226,7 +226,7 @@ Partial Public Class BudgetRegistrationForm
             Case "radAra" : lblSetumei.Text = "【粗利】粗利予算を設定・表示する場合はチェックをONにしてください"
 
             Case "cboSetlYmd" : lblSetumei.Text = "【決算年月日】予算を設定する年度を選択します"
-            Case "cboJigyou" : lblSetumei.Text = "【ﾏｽﾀの事業所】マスタに設定されている事業所で絞り込む場合は指定してください"
+            Case "cboJigyo" : lblSetumei.Text = "【ﾏｽﾀの事業所】マスタに設定されている事業所で絞り込む場合は指定してください"
 
             ' The range boxes follow the selected target: customer, salesperson, or product
             ' otherwise.
@@ -241,7 +241,7 @@ Partial Public Class BudgetRegistrationForm
                     End If
                 End If
 
-            Case "chkNotAllZero" : lblSetumei.Text = "【全ての金額0円除外】予算が設定されている(０円ではない）" & lblTaisyoNm.Text & "のみ表示します"
+            Case "chkJogaiAllZero" : lblSetumei.Text = "【全ての金額0円除外】予算が設定されている(０円ではない）" & lblTaisyoNm.Text & "のみ表示します"
             Case "chkSiyoOn" : lblSetumei.Text = "【使用しない" & lblTaisyoNm.Text & "除外】使用区分が「使用する」に設定されている" & lblTaisyoNm.Text & "のみ表示します"
 
             Case "btnKakutei" : lblSetumei.Text = "【予算入力へ進む】ボタンをクリックすると予算を表示します"
