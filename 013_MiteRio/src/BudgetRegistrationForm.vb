@@ -405,7 +405,7 @@ Partial Public Class BudgetRegistrationForm
 
     End Function
 
-    Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByVal PO_ErrMsg As String) As Integer
+    Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByRef PO_ErrMsg As String) As Integer
 
         Dim iRtn As Integer = -255
 
