@@ -1621,12 +1621,16 @@ Public Class FRM_LU13_001
             m_SelLst.Clear()
             ' Selected rows are mapped back to m_Result by row index. This holds only while spread
             ' row i is m_Result(i), as SpdDataSetting writes it and the ORDER BY in MakeSqlRead
-            ' fixes it. Each selection range adds its rows, so a row covered by two ranges is
-            ' added once per range.
+            ' fixes it. Each selection range adds its rows, and a row covered by two ranges is
+            ' added only once.
             Dim rngs() As FarPoint.Win.Spread.Model.CellRange = spd1_Main.GetSelections
+            Dim lstSelRows As New List(Of Integer)
             For Each rng As FarPoint.Win.Spread.Model.CellRange In rngs
                 For nRow As Integer = rng.Row To rng.Row + rng.RowCount - 1
-                    m_SelLst.Add(m_Result(nRow))
+                    If Not lstSelRows.Contains(nRow) Then
+                        lstSelRows.Add(nRow)
+                        m_SelLst.Add(m_Result(nRow))
+                    End If
                 Next nRow
             Next rng
 
