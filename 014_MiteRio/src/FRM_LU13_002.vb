@@ -154,12 +154,12 @@ Public Class FRM_LU13_002
             'Spredのレイアウトを整える
             '*******************************
 
-            If SetShortcutsAll(strErrMsg) <> 0 Then
+            If SetShortcutsAll(PO_ErrMsg) <> 0 Then
                 Exit Function
             End If
 
             ' The office combo is filled before InitJoken selects its initial index.
-            If FK04_SetCombo_Jigyou(True, strErrMsg, cboJigyou) < 0 Then
+            If FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then
                 Exit Function
             End If
 
@@ -169,7 +169,7 @@ Public Class FRM_LU13_002
             lblTokskKbn4.Text = gstrTOKSK_KBN4
             lblTokskKbn5.Text = gstrTOKSK_KBN5
 
-            If InitJoken(strErrMsg) <> 0 Then
+            If InitJoken(PO_ErrMsg) <> 0 Then
                 Exit Function
             End If
 
@@ -930,23 +930,23 @@ Public Class FRM_LU13_002
 
             '得意先区分1～5
             If Trim(txtTokskKbn1.Text) <> "" Then
-                stbSQL.AppendLine(" M32.TOKSK_KBN1 = '" & txtTokskKbn1.Text & "' AND ")
+                stbSQL.AppendLine(" M32.TOKSK_KBN1 = '" & Com06_ForSql(txtTokskKbn1.Text, False) & "' AND ")
             End If
 
             If Trim(txtTokskKbn2.Text) <> "" Then
-                stbSQL.AppendLine(" M32.TOKSK_KBN2 = '" & txtTokskKbn2.Text & "' AND ")
+                stbSQL.AppendLine(" M32.TOKSK_KBN2 = '" & Com06_ForSql(txtTokskKbn2.Text, False) & "' AND ")
             End If
 
             If Trim(txtTokskKbn3.Text) <> "" Then
-                stbSQL.AppendLine(" M32.TOKSK_KBN3 = '" & txtTokskKbn3.Text & "' AND ")
+                stbSQL.AppendLine(" M32.TOKSK_KBN3 = '" & Com06_ForSql(txtTokskKbn3.Text, False) & "' AND ")
             End If
 
             If Trim(txtTokskKbn4.Text) <> "" Then
-                stbSQL.AppendLine(" M32.TOKSK_KBN4 = '" & txtTokskKbn4.Text & "' AND ")
+                stbSQL.AppendLine(" M32.TOKSK_KBN4 = '" & Com06_ForSql(txtTokskKbn4.Text, False) & "' AND ")
             End If
 
             If Trim(txtTokskKbn5.Text) <> "" Then
-                stbSQL.AppendLine(" M32.TOKSK_KBN5 = '" & txtTokskKbn5.Text & "' AND ")
+                stbSQL.AppendLine(" M32.TOKSK_KBN5 = '" & Com06_ForSql(txtTokskKbn5.Text, False) & "' AND ")
             End If
 
             '会社ｺｰﾄﾞ
@@ -1107,7 +1107,7 @@ Public Class FRM_LU13_002
                                 '末日締めの場合は、１か月前の末日
                                 lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)).Substring(0, 6) & "99")
                             Else
-                                lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)))
+                                lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)).Substring(0, 6) & CStr(stTokskInfo.SIME_YMD1).PadLeft(2, "0"c))
                             End If
                         End If
 
@@ -1124,7 +1124,7 @@ Public Class FRM_LU13_002
                                 '末日締めの場合は、１か月前の末日
                                 lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)).Substring(0, 6) & "99")
                             Else
-                                lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)))
+                                lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)).Substring(0, 6) & CStr(stTokskInfo.SIME_YMD2).PadLeft(2, "0"c))
                             End If
                         End If
                     End If
@@ -1138,7 +1138,7 @@ Public Class FRM_LU13_002
                                 '末日締めの場合は、１か月前の末日
                                 lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)).Substring(0, 6) & "99")
                             Else
-                                lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)))
+                                lstAllSimeYmd.Add(Com06_DDto99(Com06_ToDate(Com06_99toDD(strTaisyouKakuteiYmd), Com06.DATESTR_TYPE.YMD).AddMonths(-1).ToString("yyyyMMdd", Globalization.DateTimeFormatInfo.InvariantInfo)).Substring(0, 6) & CStr(stTokskInfo.SIME_YMD3).PadLeft(2, "0"c))
                             End If
                         End If
                     End If
