@@ -610,13 +610,7 @@ Partial Public Class FRM_M54_001
                 ' over.
                 .Initialize()
                 .TokskCd = m_tokskCd
-                If cboTnkFl.SelectedIndex = 0 Then
-                    .TankaFl = "P"
-                ElseIf cboTnkFl.SelectedIndex = 1 Then
-                    .TankaFl = "C"
-                Else
-                    .TankaFl = "K"
-                End If
+                .TankaFl = m_tankaFl
                 .AllHin = m_allHin
                 .UseKakeRate = m_useKakeRate
                 .Junjo = cboSortOrder.SelectedIndex
@@ -626,7 +620,7 @@ Partial Public Class FRM_M54_001
                 ' A return of 15 is an error only when listing all products. Otherwise it is
                 ' treated as success and the grid may come up with only the blank entry row.
                 If intRtn = 15 Then
-                    If chkAllHin.Checked Then
+                    If m_allHin Then
                         MessageBox.Show("商品マスタにデータが登録されていません", "得意先別商品単価登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                         Exit Try
                     End If
