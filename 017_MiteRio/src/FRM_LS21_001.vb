@@ -82,13 +82,13 @@ Public Class FRM_LS21_001
             pnl1.Dock = DockStyle.Fill
 
             ' WindowState is stored as the enum's numeric string, the same form FormClosing writes
-            ' with CStr. Saved size and position are applied only when the stored state is neither
-            ' Maximized nor Normal.
+            ' with CStr. Saved size and position are applied only when the stored state is
+            ' Normal.
             If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "WindowState", strWk) = 0 And strWk <> "" Then
                 If strWk = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
                 Else
-                    If strWk <> CStr(FormWindowState.Normal) Then
+                    If strWk = CStr(FormWindowState.Normal) Then
                         If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWk) = 0 And strWk <> "" Then
                             Me.Width = CInt(strWk)
                         End If
@@ -771,16 +771,18 @@ Public Class FRM_LS21_001
             Dim frm As New FRM_COM01_Preview(C_XLS_SHEET_NM,
                                              FK01.gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM,
                                              newPrinterNm)
-            ' The document name must match the name passed to Report.Start in PrintData.
-            frm.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            If chkPreview.Checked = True Then
-                frm.ShowDialog(Me)
-            Else
-                frm.PrintDirect()
-            End If
-
-            frm.Dispose()
-            frm = Nothing
+            Try
+                ' The document name must match the name passed to Report.Start in PrintData.
+                frm.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                If chkPreview.Checked = True Then
+                    frm.ShowDialog(Me)
+                Else
+                    frm.PrintDirect()
+                End If
+            Finally
+                frm.Dispose()
+                frm = Nothing
+            End Try
 
         Catch ex As Exception
             Dim objFrame As StackFrame = New StackTrace().GetFrame(0)
