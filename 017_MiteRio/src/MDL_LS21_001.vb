@@ -1066,6 +1066,8 @@ Module MDL_LS21_001
                             PO_ErrMsg = "1次ワークの更新に失敗しました。(支払予定　前月以前)"
                         Case 1
                             PO_ErrMsg = "1次ワークの更新に失敗しました。(支払予定　当月予定)"
+                        Case 2
+                            PO_ErrMsg = "1次ワークの更新に失敗しました。(支払予定　翌月以降)"
                     End Select
                     Exit Try
                 End If
