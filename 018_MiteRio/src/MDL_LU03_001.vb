@@ -447,6 +447,8 @@ Module MDL_LU03_001
                             Exit Do
                         End If
                     End If
+                    l_loop -= 1
+                    If l_loop < 0 Then Exit Do
                 Loop
             End If
 
