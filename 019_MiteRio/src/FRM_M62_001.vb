@@ -1907,10 +1907,10 @@ Exit_Function:
 
             With spdMaster.ActiveSheet
 
-                ' The final row is left out here. SpdAddRow keeps a blank entry row at the end
-                ' when add rights are held. KousinHinSyu walks the same range, so the two loops
+                ' The final row is left out when add rights are held, since SpdAddRow keeps a
+                ' blank entry row at the end. KousinHinSyu walks the same range, so the two loops
                 ' must change together.
-                For intRow = 0 To .RowCount - 2
+                For intRow = 0 To .RowCount - If(m_kengenAdd, 2, 1)
 
                     blnUpdFg = False
                     blnItiranTourokuFg = False
@@ -2064,7 +2064,7 @@ Exit_Function:
 
             With spdMaster.ActiveSheet
 
-                For intRow = 0 To .RowCount - 2
+                For intRow = 0 To .RowCount - If(m_kengenAdd, 2, 1)
 
                     ' Resetting per row means a row with no action keeps KousinSiji at 0 and is
                     ' skipped below.
@@ -2287,9 +2287,11 @@ Exit_Function:
                               & st.GetFrame(0).GetMethod.Name
 
         Finally
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            If Not bgWorkerHyoji.IsBusy Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
