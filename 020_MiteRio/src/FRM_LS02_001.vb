@@ -1155,9 +1155,8 @@ Public Class FRM_LS02_001
                     Dim dr As DataRow = table.Rows(ii)
 
                     ' No page check is made before the first row of a table, since its page was
-                    ' just started or broken. None is made before the last row either, so the
-                    ' final row of a group is never moved to a new page by this check.
-                    If ii <> 0 And ii <> table.Rows.Count - 1 Then
+                    ' just started or broken.
+                    If ii <> 0 Then
                         Call KaiPage(CStr(dr("GRP_CD")), CStr(dr("GRP_RM")), False, False)
                     End If
 
