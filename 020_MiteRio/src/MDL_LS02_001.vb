@@ -58,7 +58,8 @@ Module MDL_LS02_001
     Public Function GetData(ByRef PO_ds As DataSet, ByRef PO_ErrMsg As String) As Integer
         ' Returns 0 on success, including when nothing matches; PO_ds then has no tables. Returns
         ' -255 on failure, with PO_ErrMsg set. On success each group is its own table named by
-        ' GRP_RM and ends in a subtotal row. The last table also ends in the grand total row.
+        ' GRP_RM (GRP_RM(GRP_CD) when that name is already taken) and ends in a subtotal row.
+        ' The last table also ends in the grand total row.
         Dim strSql As New StringBuilder
         Dim RtnCode As Integer = -255
 
@@ -113,6 +114,9 @@ Module MDL_LS02_001
                     Loop
 
                     wDtTable.TableName = strSokoNm
+                    If PO_ds.Tables.Contains(strSokoNm) Then
+                        wDtTable.TableName = strSokoNm & "(" & strKey & ")"
+                    End If
                     PO_ds.Tables.Add(wDtTable)
 
                     'テーブルが分割されたので一行追加されている
@@ -173,7 +177,7 @@ Module MDL_LS02_001
                     NewRow("GOKEI_ROW") = 1
                     NewRow("GRP_CD") = CStr(WorkDt.Rows(0).Item("GRP_CD"))
                     NewRow("GRP_RM") = CStr(WorkDt.Rows(0).Item("GRP_RM"))
-                    NewRow("HIN_NM1") = "＊ " & WorkDt.TableName & " 計 ＊"
+                    NewRow("HIN_NM1") = "＊ " & CStr(WorkDt.Rows(0).Item("GRP_RM")) & " 計 ＊"
                     NewRow("ZEIOFF") = D_ZeiOff(0)
                     NewRow("HAIFU_KIN_KANZEI") = HaifuKin_Kanzei(0)
                     NewRow("HAIFU_KIN_SYOKEIHI") = HaifuKin_Syokeihi(0)
