@@ -84,6 +84,7 @@ Module MDL_M02_Main
             If Not intRtn.Equals(0) Then
                 ' エラーメッセージは CommonFunctions でセットされている
                 MessageBox.Show(strErrMsg, MDL_M02_Main.C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                strErrMsg = ""
                 Exit Sub
             End If
 
