@@ -87,6 +87,7 @@ Public Class NewCompanyYearForm
                 e.Handled = True
                 ' F5 runs the same path as the OK button. btnOk_Click does not use its sender or
                 ' e.
+                Me.Validate()
                 btnOk_Click(Nothing, Nothing)
         End Select
     End Sub
