@@ -545,9 +545,9 @@ Partial Public Class DepositTransferForm
                 Dim strSeqsk_Cd As String
                 Dim drSrch() As DataRow
                 With m_SpdInfo
-                    ' This loop visits every sheet row one at a time, with the row offset added by
-                    ' .Fld(0).Dan.
-                    For i = 0 To spd1_Main.RowCount - 1
+                    ' This loop visits the first sheet row of each record, with the row offset added by
+                    ' .Fld(n).Dan.
+                    For i = 0 To spd1_Main.RowCount - 1 Step .DanSuu
 
                         '修正対象として指定された売上請求コードを元に売上請求マスタの請求額を発行額に入れ込む
                         strSeqsk_Cd = SpdComm.GetCellValue_String(spd1_Main, i + .Fld(0).Dan, .Fld(0).Retu)
