@@ -127,9 +127,9 @@ Partial Public Class DepositTransferForm
                     Case TypeOf m_curEditor Is Ctl_GcColorNum
                         With DirectCast(m_curEditor, Ctl_GcColorNum)
                             blnValueChanged = .Modified
-                            ' Value is read without a HasValue check. If the number box is empty
-                            ' this throws, the Catch reports it, and no cell is written.
-                            decNum = .Value.Value
+                            ' An empty number box is read as 0, so a cleared amount is written as
+                            ' 0.
+                            decNum = .Value.GetValueOrDefault()
                         End With
                     Case TypeOf m_curEditor Is Ctl_GcColorDate
                         With DirectCast(m_curEditor, Ctl_GcColorDate)
