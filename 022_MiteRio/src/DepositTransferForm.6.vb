@@ -120,7 +120,11 @@ Partial Public Class DepositTransferForm
 
                     ' Loads the existing linked slip so the whole slip, header and details, can be
                     ' sent back marked for deletion.
-                    m_clsNyk.GetOneDenpyo(dr("KO_DATA_NO"), Hd, PO_ErrMsg, False)
+                    If m_clsNyk.GetOneDenpyo(dr("KO_DATA_NO"), Hd, PO_ErrMsg, False) <> RTN_OK Then
+                        ' Only a slip that is no longer there (15) comes back without a message.
+                        If PO_ErrMsg = "" Then PO_ErrMsg = "指定された入金伝票は既に削除されています。" & vbCrLf & "（入金データヘッダ　データNo[" & CStr(dr("KO_DATA_NO")) & "]）"
+                        Exit Try
+                    End If
 
                     Hd.KousinSiji = ReceiptDataAccess.EditKind.Del
 
@@ -559,6 +563,7 @@ Partial Public Class DepositTransferForm
             End If
 
             bKickFlg = True
+            objProcess.Dispose()
 
             bgwKick_NoWait.RunWorkerAsync()
             bTaskCreateFlg = True
