@@ -433,13 +433,12 @@ Public Class ExportOptionForm
                 Dim strData As String
                 Dim strCol As String
                 Dim strJpn As String
-                ' The header is always joined with tabs, whatever PI_Kugiri is. Only data lines
-                ' use PI_Kugiri.
+                ' The header is joined with PI_Kugiri, the same as the data lines.
                 If PI_ColTitle Then
                     strData = ""
                     For i = 0 To PI_OutList.Count - 1
                         If i <> 0 Then
-                            strData = strData & vbTab
+                            strData = strData & PI_Kugiri
                         End If
                         strData = strData & PI_OutList(i).JpnColNm
                     Next i
@@ -470,7 +469,7 @@ Public Class ExportOptionForm
                                     ' Values are trimmed and their CRLFs become spaces; lone LFs
                                     ' are kept. With Kakomi set to a double quote, the value " ab
                                     ' " is written as "ab".
-                                    strData = strData & PI_Kakomi & Replace(Trim(.Rows(j).Item(strCol)), vbCrLf, " ") & PI_Kakomi
+                                    strData = strData & PI_Kakomi & Replace(Replace(Trim(.Rows(j).Item(strCol)), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                                 Else
                                     ' A null text value still takes its enclosing pair, so with a
                                     ' double quote it is written as two quotes.

@@ -195,7 +195,7 @@ Public Class C16Tests
         Assert.True(done)
         Dim lines() As String = File.ReadAllLines(outFile, Encoding.GetEncoding("shift_jis"))
         Assert.Equal(3, lines.Length)
-        Assert.StartsWith("操作日時" & vbTab & "ﾛｸﾞｲﾝ担当者ｺｰﾄﾞ", lines(0))
+        Assert.StartsWith("操作日時,ﾛｸﾞｲﾝ担当者ｺｰﾄﾞ", lines(0))
         Dim first() As String = lines(1).Split(","c)
         Assert.Equal(11, first.Length)
         Assert.Equal("起動", first(4))
