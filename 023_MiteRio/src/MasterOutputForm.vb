@@ -266,7 +266,7 @@ Public Class MasterOutputForm
     Private Sub btnSansyo_Click(sender As System.Object, e As System.EventArgs) Handles btnSansyo.Click
         Dim strMsg As String = ""
         Try
-            Dim xlsDialog As New System.Windows.Forms.SaveFileDialog
+            Using xlsDialog As New System.Windows.Forms.SaveFileDialog
             If Trim(txtFileNm.Text) <> "" Then
                 Try
                     ' GetName and GetParentPath throw on a path they cannot parse. In that case
@@ -298,6 +298,7 @@ Public Class MasterOutputForm
                 txtFileNm.Text = xlsDialog.FileName
                 txtFileNm.Focus()
             End If
+            End Using
 
         Catch Exp As Exception
             Dim stackTrace As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace
