@@ -190,12 +190,16 @@ Module OperationLogData
         Dim f_strErrMsg As String = ""
 
         Try
-            ' CInt throws when SaveLogM is empty or not numeric; the exception is swallowed and
-            ' nothing is written.
+            ' CInt throws when SaveLogM is empty or not numeric; nothing is written and the
+            ' error message is shown to the user.
             FK01_WriteUnyoInfo("", "", "LOGSAVE_MONTH", CInt(m_Joken.SaveLogM).ToString(), f_strErrMsg, True, True, "", "", "", "")
         Catch ex As Exception
-
+            f_strErrMsg = ex.Message
         End Try
+
+        If f_strErrMsg <> "" Then
+            MsgBox(f_strErrMsg, MsgBoxStyle.Exclamation)
+        End If
 
     End Sub
 
