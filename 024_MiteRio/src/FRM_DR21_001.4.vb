@@ -514,9 +514,6 @@ Partial Public Class FRM_DR21_001
         Dim ctlFocus As Control = Nothing
 
         Try
-            '●操作ログ出力
-            FK01_WriteOpeLog("表示", "発注No: " & Me.txtHtuNo.Text & ", " & " 仕入先コード: " & Me.lblSirskCd.Text)
-
             ' Blocks user input while the data loads.
             Me.Enabled = False
 
@@ -529,6 +526,9 @@ Partial Public Class FRM_DR21_001
 
             ' m_Rireki and m_nRirekiPos must point to a valid entry once the key check passes.
             lblSirskCd.Text = m_Rireki(m_nRirekiPos).SIRSK_CD
+
+            '●操作ログ出力
+            FK01_WriteOpeLog("表示", "発注No: " & Me.txtHtuNo.Text & ", " & " 仕入先コード: " & Me.lblSirskCd.Text)
             lblRirekiCnt.Text = CStr(m_Rireki.Count)
             Me.lblNotice.Visible = False '韓国増値税
 
