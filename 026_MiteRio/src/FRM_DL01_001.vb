@@ -485,7 +485,7 @@ Public Class FRM_DL01_001
             'Spread 非表示
             spdBody.Visible = False
 
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 '処理中ウィンドウ表示
                 '更新中のため画面操作もメッセージも止める
                 m_frmSyori = New FRM_COM09_001(Me, True, "データ取得中", "データ表示中")
@@ -1276,6 +1276,7 @@ Public Class FRM_DL01_001
                                 OrElse CType(WkDrs(iii - 1)("DENKU_CD"), String) = "CA4" Then
                                 ''new page 改ページ before 明細行数１１行を超えた時 もしくは改ページがくる時改ページ
                                 lngPage = lngPage + 1
+                                lngLine = C_DSN_MEISAI_CNT * (lngPage - 1) + 1
                                 MakeNewPage(lngPage, drCurrent)
                                 ComItem = 0
                             Else
@@ -1430,6 +1431,7 @@ Public Class FRM_DL01_001
                         ElseIf CInt(WkDrs(0)("TAX_PROC_FL")) = 0 Then
                             .Cell("**品名１", 0, ComItem).Value = "＊＊　税抜金額(" & m_TotalByZeirit(ii).KAZEI_RM & " " & m_TotalByZeirit(ii).ZEIRIT & "%)　＊＊"
                             .Cell("**金額", 0, ComItem).Value = m_TotalByZeirit(ii).ZEIOFF.ToString("#,##0")
+                            lngLine = lngLine + 1
                         End If
                     Next
                 End If
