@@ -44,7 +44,7 @@ Public Class FRM_FK26_SIHA
 				' is against CStr of the enum value.
 				If CStr(FormWindowState.Maximized) = strWork Then
 					Me.WindowState = FormWindowState.Maximized
-				ElseIf CStr(FormWindowState.Normal) <> strWork Then
+				ElseIf CStr(FormWindowState.Normal) = strWork Then
 					If Com05.Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And _
 					   strWork <> "" Then
 						Me.Width = CInt(strWork)
