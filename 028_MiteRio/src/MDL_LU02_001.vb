@@ -391,7 +391,7 @@ Module MDL_LU02_001
         Dim meisaiSortDef As New List(Of MeisaiSortDef)
         Dim colSelectList As New List(Of String)
         Const NAME__TARGET_KIN As String = "B.KIN"
-        Const NAME__KESI_ZAN As String = "IsNull(KESI.SHA_KIN - KESI.KESI_KIN, 0) AS KESI_ZAN"
+        Const NAME__KESI_ZAN As String = "IsNull(KESI.NYUKN_KIN - KESI.KESI_KIN, 0) AS KESI_ZAN"
         Try
             'ｴﾗ-ﾒｯｾｰｼﾞｸﾘｱ
             PO_ErrMsg = ""
@@ -574,9 +574,9 @@ Module MDL_LU02_001
             If Not .Tekiyou_Like = "" Then JokenSQL.AppendLine("(H.TEKI_NM1 LIKE '%" & Com06_ForSql(.Tekiyou_Like, False) & "%' OR H.TEKI_NM2 LIKE '%" & Com06_ForSql(.Tekiyou_Like, False) & "%') AND ")
             If Not .TukaCd = "" Then JokenSQL.AppendLine("H.TUKA_CD = '" & Com06_ForSql(.TukaCd, False) & "' AND ")
 
-            ' This block runs only when an import flag is off. IMPORT_FL 0 is normal entry and 2
+            ' This block runs only when exactly one import flag is on. IMPORT_FL 0 is normal entry and 2
             ' is FB import, matching the インポート label in MakeCellDef.
-            If Not (.ImportFl_None AndAlso .ImportFl_Fb) Then
+            If Not (.ImportFl_None AndAlso .ImportFl_Fb) AndAlso (.ImportFl_None OrElse .ImportFl_Fb) Then
                 Dim _SQL As New StringBuilder
                 _SQL.Length = 0
                 If .ImportFl_None Then _SQL.AppendLine("H.IMPORT_FL = " & 0 & "  ")
@@ -875,8 +875,9 @@ Module MDL_LU02_001
             End If
         Next
         ' The balance is NYUKN_KIN minus KESI_KIN, or 0 when the receipt has no work row.
+        ' It is counted on the first selected line of each receipt only; other lines give 0.
         If m_Joken.JokenNm = "消込残合計表" Then
-            strw.AppendLine(" IsNull(KESI.NYUKN_KIN - KESI.KESI_KIN, 0) AS TARGET_KIN ")
+            strw.AppendLine(" (CASE WHEN ROW_NUMBER() OVER (PARTITION BY H.DATA_NO ORDER BY B.LINE_NO) = 1 THEN IsNull(KESI.NYUKN_KIN - KESI.KESI_KIN, 0) ELSE 0 END) AS TARGET_KIN ")
         Else
             strw.AppendLine(" (B.KIN) AS TARGET_KIN ")
         End If
