@@ -281,7 +281,7 @@ Partial Module JournalExportModule
                         End Select
                     Else
                         .KARI_HJO = CStr(Drow("C81_KARI_HJO")).Trim
-                        If CStr(Drow("DENKU_CD")).Trim <> "311" Then
+                        If CStr(Drow("DENKU_CD")).Trim <> "311" AndAlso CStr(Drow("DENKU_CD")).Trim <> "381" Then
                             KmkUserBMN = .KARI_HJO
                         End If
                     End If
