@@ -257,7 +257,7 @@ Partial Module JournalExportModule
                     Else
                         .KARI_HJO = CStr(drData.Item("C81_KARI_HJO")).Trim
                         Select Case CStr(drData.Item("DENKU_CD")).Trim
-                            Case "311"
+                            Case "311", "381"
                             Case Else
                                 '部課の場合は合算しない 2012/06/18
                                 TokubetStr = .KARI_HJO
