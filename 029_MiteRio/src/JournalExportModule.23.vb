@@ -582,6 +582,7 @@ Partial Module JournalExportModule
                         If Com05.Com05_PathSeparate(g_sSiwakeTxt_FullPath, sDir, sFile) <> C_OK Then
                             PO_ErrMsg = "フルパス文字列の分割に失敗しました。" & vbCrLf &
                                         "（フルパス＝" & g_sSiwakeTxt_FullPath & "）"
+                            Return C_ERROR
                         End If
 
                         '2017.6 仕訳テキストファイル名を変更
