@@ -103,16 +103,16 @@ Public Class AddTaxCategoryForm
     '---------------------------------------
     Private Function FncErrCheck() As Integer
         Dim msg As String = ""
-        ' Stays -255 unless both boxes are non-empty. Exit Try skips the message, but Finally
+        ' Stays -255 unless both boxes hold more than spaces. Exit Try skips the message, but Finally
         ' still runs.
         Dim intRet As Integer = -255
 
         Try
             ' Code is checked before name, so focus goes to the first empty box.
-            If Me.txtKazei.Text = "" Then
+            If Me.txtKazei.Text.Trim = "" Then
                 Me.ActiveControl = Me.txtKazei
                 msg = "課税区分ｺｰﾄﾞを入力してください"
-            ElseIf Me.txtKazeiNm.Text = "" Then
+            ElseIf Me.txtKazeiNm.Text.Trim = "" Then
                 Me.ActiveControl = Me.txtKazeiNm
                 msg = "課税区分名を入力してください"
             Else
