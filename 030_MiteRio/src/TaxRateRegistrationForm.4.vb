@@ -408,6 +408,10 @@ Partial Public Class TaxRateRegistrationForm
     End Sub
 
     Private Sub bgwKousin_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwKousin.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            m_BgKousin.Result = bgKousinResult.Err
+            m_BgKousin.ErrMsg = e.Error.Message
+        End If
         RaiseEvent_AfterBgwKousin()
     End Sub
 
