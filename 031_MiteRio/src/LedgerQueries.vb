@@ -287,8 +287,8 @@ Module LedgerQueries
                 strSQL.AppendLine(" R21.SIRSK_CD,")
                 strSQL.AppendLine(" R21.DATA_NO,")
                 strSQL.AppendLine(" LEFT(R21.DEN_YMD,6) AS DEN_YM,")
-                ' Monthly payments are taken as ZEIOFF alone.
-                strSQL.AppendLine(" R21.ZEIOFF AS NYKSHA_GOKEI,")
+                ' Monthly payments are taken as ZEIOFF + ZEI, as in SubMakeSql_RuiSha.
+                strSQL.AppendLine(" R21.ZEIOFF + R21.ZEI AS NYKSHA_GOKEI,")
                 strSQL.AppendLine(" SK.SIRSK_RM")
                 strSQL.AppendLine("FROM")
                 strSQL.AppendLine(" R21_SIRSHA AS R21")
