@@ -1102,7 +1102,7 @@ ChangeNounyuCdExit:
                 '対象コードの存在チェック
                 intRtn = FK02.FK02_Search_Chokuso("", m_ChgList(i).OldCd, False, FK02.FK02Siyokbn.SiyoAll, "")
                 If intRtn = 0 Then
-                    strChokusoNm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim & " " & gusrFK02_Chokuso.CHOKUSO_NM1.Trim
+                    strChokusoNm = gusrFK02_Chokuso.CHOKUSO_NM1.Trim & " " & gusrFK02_Chokuso.CHOKUSO_NM2.Trim
                 ElseIf intRtn = 15 Then
                     PO_ErrMsg = "旧コード [ " & m_ChgList(i).OldCd & "] は登録されていません"
                     GoTo ChangeChokusoCdExit
@@ -3028,7 +3028,7 @@ ChangeInpmanExit:
                     strCommand = strCommand & " B.JDATA_NO = H.JDATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' "
                     strCommand = strCommand & "WHERE H.KAISYA_CD = '" & gstrKaiCd & "' "
 
-                Case "D22 HTU_BD"
+                Case "D22_HTU_BD"
                     strCommand = "SELECT H.CNTER FROM D21_HTU_HD AS H WITH (UPDLOCK) "
                     strCommand = strCommand & "INNER JOIN " & PI_Table & " AS B ON "
                     strCommand = strCommand & " B." & PI_Col & "  = '" & Replace(PI_OldCd, "'", "''") & "' AND "
@@ -3038,18 +3038,18 @@ ChangeInpmanExit:
 
                 ' These body tables share a DATA_NO join to their header. D81_SHA_HD reaches
                 ' the inner Case Else and is joined to itself.
-                Case "D11_URI_BD",
-                     "D32 SIR_BD",
+                Case "D12_URI_BD",
+                     "D32_SIR_BD",
                      "D42_NYUSYU_BD",
                      "D72_NYUKN_BD",
                      "D81_SHA_HD"
 
                     Dim strTblHD As String
                     Select Case PI_Table
-                        Case "D11_URI_BD"
+                        Case "D12_URI_BD"
                             strTblHD = "D11_URI_HD"
 
-                        Case "D32 SIR_BD"
+                        Case "D32_SIR_BD"
                             strTblHD = "D31_SIR_HD"
 
                         Case "D42_NYUSYU_BD"
