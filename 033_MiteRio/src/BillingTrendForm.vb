@@ -647,6 +647,7 @@ Exit_Function:
                 '中止処理
                 If MDL_LU14_Main.m_frmSyori.CancelClicked = True Then
                     strMsg = "処理を中止しました。"
+                    intRet = -255
                     Exit Try
                 End If
 
@@ -1331,8 +1332,8 @@ Exit_Function:
 
                 For intCnt As Integer = 0 To dt.Rows.Count - 1
 
-                    ' The first and last rows of a client never start a new page.
-                    If intCnt <> 0 And intCnt <> dt.Rows.Count - 1 Then
+                    ' The first row of a client never starts a new page.
+                    If intCnt <> 0 Then
 
                         ' An overflow page passes an empty group name. It repeats the header of
                         ' the same client through intKey.
@@ -1381,6 +1382,7 @@ Exit_Function:
                     '中止処理
                     If MDL_LU14_Main.m_frmSyori.CancelClicked = True Then
                         strMsg = "処理を中止しました。"
+                        intRet = -255
                         Exit Try
                     End If
 
