@@ -197,6 +197,15 @@ Public Class CLS_M67_TukaTnk
                 Exit Try
             End If
 
+            With m_Joken
+                If .tukaCd_Hissu Then
+                    If .TukaCd.Trim() = "" Then
+                        PO_ErrMsg = "通貨コードを指定してください"
+                        Exit Try
+                    End If
+                End If
+            End With
+
             '国内単価マスタ読み込み
             sSql = ""
             sSql = FncMakeSqlRead()
@@ -208,8 +217,7 @@ Public Class CLS_M67_TukaTnk
                 PO_ErrMsg = "通貨別単価マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf udtErr = Com01Def.Com01Err.Inv Then
-                ' Unlike the list version, the required-currency check is not made here. Blank
-                ' criteria go straight into the SQL.
+                ' As in the list version, the required-currency check is made before the read.
                 iRtn = 15
                 Exit Try
             End If
