@@ -550,7 +550,7 @@ Public Class FRM_M67_001
     ''' when it sits in a scrolling column. TopChange applies the same rule to frozen rows.
     ''' </summary>
     Private Sub spdMeisai_LeftChange(sender As Object, e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdMeisai.LeftChange
-        If m_curEditor IsNot Nothing Then
+        If m_curEditor IsNot Nothing OrElse (m_curRow < spdMeisai.ActiveSheet.RowCount AndAlso SpdComm.GetCellState_Editable(spdMeisai.ActiveSheet, m_curRow, m_curCol)) Then
             If m_curCol >= spdMeisai.ActiveSheet.FrozenColumnCount Then
                 Call ResizeEditor()
             End If
@@ -567,7 +567,7 @@ Public Class FRM_M67_001
     End Sub
 
     Private Sub spdMeisai_TopChange(sender As Object, e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMeisai.TopChange
-        If m_curEditor IsNot Nothing Then
+        If m_curEditor IsNot Nothing OrElse (m_curRow < spdMeisai.ActiveSheet.RowCount AndAlso SpdComm.GetCellState_Editable(spdMeisai.ActiveSheet, m_curRow, m_curCol)) Then
             If m_curRow >= spdMeisai.ActiveSheet.FrozenRowCount Then
                 Call ResizeEditor()
             End If
@@ -1212,6 +1212,9 @@ Public Class FRM_M67_001
                         Call HideEditor()
                         intNextRow = m_curRow
                         intNextCol = spdMeisai.ActiveSheet.ColumnCount - 1
+                        Do While intNextCol > m_curCol AndAlso Not spdMeisai.ActiveSheet.Columns(intNextCol).Visible
+                            intNextCol -= 1
+                        Loop
                         Call ShowEditor(intNextRow, intNextCol)
                     End If
             End Select
@@ -1807,6 +1810,14 @@ Public Class FRM_M67_001
 
         Dim strErrMsg As String = ""
         Dim blnWorkStart As Boolean = False
+
+        If m_mode = MyMode.Kakutei Then
+            Call HideEditor()
+            If MessageBox.Show("表示内容を破棄してよろしいですか？", "通貨別単価登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.No Then
+                ShowEditor(m_curRow, m_curCol)
+                Exit Sub
+            End If
+        End If
 
         Try
 
