@@ -325,7 +325,7 @@ Public Class FRM_M67_002
                     wkLine = ""
                     For j = 0 To PI_OutList.Count - 1
                         If j <> 0 Then
-                            wkLine = wkLine & vbTab
+                            wkLine = wkLine & PI_Kugiri
                         End If
                         wkLine = wkLine & PI_OutList(j).JpnColNm
                     Next
@@ -421,6 +421,7 @@ Public Class FRM_M67_002
         Dim SelDs As DataSet = Nothing
         Dim rwCnt As Integer
         Dim res As Integer = -255        '//V1.8 VSNetコンバート対応
+        Dim XlXP As OfficeOpenXml.ExcelPackage = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -455,7 +456,7 @@ Public Class FRM_M67_002
                 XlFI.Delete()
                 XlFI = New System.IO.FileInfo(PI_FileNm)
             End If
-            Dim XlXP As OfficeOpenXml.ExcelPackage = New ExcelPackage(XlFI)
+            XlXP = New ExcelPackage(XlFI)
             Dim XlWS As ExcelWorksheet = XlXP.Workbook.Worksheets.Add("Sheet1")
             ' Row 1 holds the headings and data starts at row 2. EPPlus cells are 1-based, so list
             ' index i maps to column i + 1.
@@ -540,6 +541,11 @@ Public Class FRM_M67_002
                 End If
             Catch ex As Exception
             End Try
+
+            If XlXP Is Nothing = False Then
+                XlXP.Dispose()
+                XlXP = Nothing
+            End If
         End Try
         Return res
     End Function
