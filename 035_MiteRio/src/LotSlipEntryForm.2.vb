@@ -129,7 +129,7 @@ Partial Public Class LotSlipEntryForm
             'グローバル変数定義宣言
             '----------------------------------------------
             m_fntBold = New Font(Me.btnMoveFirst.Font, Me.btnMoveFirst.Font.Style Or FontStyle.Bold)        'フォント設定（太字）
-            m_fntUnBold = New Font(Me.btnMoveFirst.Font, Me.btnMoveFirst.Font.Style Xor FontStyle.Bold)     'フォント設定（ボールド解除）
+            m_fntUnBold = New Font(Me.btnMoveFirst.Font, Me.btnMoveFirst.Font.Style And Not FontStyle.Bold)     'フォント設定（ボールド解除）
             ' The data number and the labels are cleared on every load so no earlier slip stays on
             ' screen.
             m_nDataNo = 0
