@@ -118,6 +118,7 @@ Public Class CLS_C21_Nengo
             ' Cleared before the read, so on any failure the caller is left with an empty list.
             PO_DataList.Clear()
 
+            m_Joken.Initialize()
             wsql = MakeSqlRead()
 
             w_ds = New DataSet
