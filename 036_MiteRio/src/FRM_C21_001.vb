@@ -1179,7 +1179,9 @@ Partial Public Class FRM_C21_001
                     intResult = GetPreRowNo(PI_Row, intRowPre)
                     If intResult < 0 Then Exit Sub
 
-                    If GetCellValue_Date(spdMaster.ActiveSheet, intRowPre, enmCol.EndYmd) <> "" And Com06_DayFmt(GetCellValue_Date(spdMaster.ActiveSheet, intRowPre, enmCol.EndYmd)) <> C_MAX_DATE Then
+                    If intRowPre < 0 Then
+                        .Cells(PI_Row, enmCol.StartYmd).Text = C_MIN_DATE                                                               '前行がない場合
+                    ElseIf GetCellValue_Date(spdMaster.ActiveSheet, intRowPre, enmCol.EndYmd) <> "" And Com06_DayFmt(GetCellValue_Date(spdMaster.ActiveSheet, intRowPre, enmCol.EndYmd)) <> C_MAX_DATE Then
                         wkDateTime = Com06_ToDate(.Cells(intRowPre, enmCol.EndYmd).Text, True).AddDays(1)
                         .Cells(PI_Row, enmCol.StartYmd).Text = wkDateTime.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo)     '終了日の翌日
                     Else
@@ -2083,13 +2085,13 @@ Partial Public Class FRM_C21_001
     Private Sub bgWorkerKousin_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgWorkerKousin.RunWorkerCompleted
         Const C_PROGRAM_NAME = C_GAMEN_NAME & "更新処理用バックグラウンドワーカ終了処理"
         Dim strErrMsg As String = ""
-        Dim intResult As Integer
+        Dim intResult As Integer = -255
 
         Try
             ' KousinNengo returns only 0 or -255, so the grid reloads only after a successful
             ' save. After a failure the edited grid stays as it is.
             If CInt(e.Result) <> -255 Then
-                FncShowItiran()
+                intResult = FncShowItiran()
             End If
 
         Catch ex As Exception
@@ -2097,9 +2099,12 @@ Partial Public Class FRM_C21_001
             strErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetFrame(0).GetMethod().ReflectedType.ToString & vbCrLf & st.GetFrame(0).GetMethod().Name
         Finally
 
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            ' Once the reload worker has started, its completion handler restores the form.
+            If intResult <> 0 Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
 
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
