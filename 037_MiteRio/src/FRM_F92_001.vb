@@ -109,9 +109,10 @@ Partial Public Class FRM_F92_001
 
             'スプレッドの定義
             If SetSpdDefine() <> 0 Then
-                ' A failed spread definition leaves sErrmsg empty, so no message is shown and
-                ' DialogResult is not set to Abort. The data class, the lists, the restored
-                ' conditions and the title menu are all left unset.
+                ' SetSpdDefine has already shown its own message, so the form is only marked Abort.
+                ' The data class, the lists, the restored conditions and the title menu are all
+                ' left unset.
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Try
             End If
 
@@ -176,8 +177,8 @@ Partial Public Class FRM_F92_001
                       New StackTrace().GetFrame(0).GetMethod().ReflectedType.ToString & vbCrLf &
                       New StackTrace().GetFrame(0).GetMethod().Name
         Finally
-            ' Only a caught exception fills sErrmsg here, so the form is marked Abort only in that
-            ' case.
+            ' Only a caught exception fills sErrmsg here; a failed spread definition was marked
+            ' Abort above.
             If sErrmsg <> "" Then
                 MessageBox.Show(sErrmsg, "WebReportアカウント追加", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
