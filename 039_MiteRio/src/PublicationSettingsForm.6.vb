@@ -210,6 +210,10 @@ Partial Public Class PublicationSettingsForm
                     Dim MailHonbun As New gtypWRMailHonbun
                     '公開通知メールの本文を取得
                     If GetWRMailHonbun("04_ChoboKokai", MailHonbun, PO_ErrMsg) < 0 Then
+                        WW_MailErrCnt = 1
+                        WW_MailSicired = 1
+                        WW_ErrInfoAll = WW_ErrInfoAll & "◆エラー対象 [ﾒｰﾙｱﾄﾞﾚｽ(ﾒｲﾝ)] " & CStr(WW_WRChoboInfo.Tables(0).Rows(j)("UserMail")).Trim & " / [得意先名] " & CType(WW_WRChoboInfo.Tables(0).Rows(j)("TOKSK_NM1"), String) & vbCrLf
+                        WW_ErrInfoAll = WW_ErrInfoAll & "エラー内容：" & PO_ErrMsg & vbCrLf & vbCrLf
                         GoTo Next_j
                     End If
 
