@@ -142,10 +142,9 @@ Partial Public Class PublicationSettingsForm
 
                             Dim tmpMailHonbun As gtypWRMailHonbun = Nothing
                             If GetWRMailHonbun("04_ChoboKokai", tmpMailHonbun, PO_ErrMsg) < 0 Then
-                                ' Exit For leaves only the row loop of the current selection
-                                ' range; processing resumes with the next range, and the
-                                ' method can still return 0.
-                                Exit For
+                                ' A failure here aborts the whole run with -255, even though
+                                ' emails for earlier accounts may already have been sent.
+                                Exit Try
                             End If
 
                             Dim mailMessage = New MimeMessage
