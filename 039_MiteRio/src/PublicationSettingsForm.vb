@@ -101,6 +101,7 @@ Partial Public Class PublicationSettingsForm
             ' A nonzero result leaves here before the partner class, the lists and the saved
             ' conditions are set, and no message is shown because strMsg is still empty.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
@@ -272,6 +273,7 @@ Partial Public Class PublicationSettingsForm
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             strMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString() & vbCrLf & st.GetMethod().Name
         Finally
+            Me.Cursor = Cursors.Default
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, "WebReport公開設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
