@@ -238,7 +238,7 @@ Exit_Function:
                     .ShowActiveCell(CType(3, FarPoint.Win.Spread.VerticalPosition), CType(3, FarPoint.Win.Spread.HorizontalPosition))
                 End With
             Else
-                ' Only the template is left, so it is shown again, because ShowData_T hides it.
+                ' Only the template is left, so it is shown and made active.
                 spdMain.Sheets(0).Visible = True
                 spdMain.ActiveSheetIndex = 0
             End If
@@ -272,6 +272,7 @@ Exit_Function:
                 End If
             Catch ex As Exception
             End Try
+            spdMain.Visible = True
             Me.Enabled = True
             Me.Cursor = Cursors.Default
 
@@ -716,8 +717,10 @@ Exit_Function:
             Next
 
             ' 原簿シートの非表示
-            spdMain.Sheets(0).Visible = False
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.Sheets(0).Visible = False
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             ' 正常終了
             ShowData_T = 0
