@@ -270,7 +270,7 @@ NextLoop:
             Else
                 m_denKei.KaiShaKin -= CDec(PI_Row("SHA_KIN"))
             End If
-            m_denKei.MiKesiKin -= CDec(PI_Row("KESI_TAISYO")) + CDec(PI_Row("KESI_KIN"))
+            m_denKei.MiKesiKin -= CDec(PI_Row("KESI_TAISYO")) - CDec(PI_Row("KESI_KIN"))
         End If
 
         '全ての消込み日付の中で一番遅いもの（＝同じ伝票内一番遅い消込み日付(20090209)）を求め、
