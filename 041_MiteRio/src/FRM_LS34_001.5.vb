@@ -129,16 +129,16 @@ Partial Public Class FRM_LS34_001
                 m_prtJoken.AppendLine("仕入先: " & txtSirskCdFr.Text & " " & lblSirskRmFr.Text & "～" & txtSirskCdTo.Text & " " & lblSirskRmTo.Text)
             End If
 
-            'エクセルの出力を行う
-            If (SetExceDirectOut(Me, "未払金元帳", Me.spdMain, m_prtJoken, wkMsg) <> 0) Then
-                Exit Sub
-            End If
-
             '消費税の処理
             If m_Joken.ZeiSyutuHou = FKDef.genmZeiSansyutu.Gyou Then
                 m_prtJoken.AppendLine("税表示: 調整税")
             Else
                 m_prtJoken.AppendLine("税表示: 一括税")
+            End If
+
+            'エクセルの出力を行う
+            If (SetExceDirectOut(Me, "未払金元帳", Me.spdMain, m_prtJoken, wkMsg) <> 0) Then
+                Exit Sub
             End If
 
         Catch ex As Exception
@@ -377,7 +377,7 @@ Exit_Function:
                 End If
 
                 ' The opening balance row is printed only in payee mode.
-                If Not chkSirsk_Out.Checked Then
+                If Not m_Joken.chkSirsk_Out Then
                     '期首残高行の印刷を行う
                     If (PrintRowKurikosi(WrkMsg) < 0) Then
                         GoTo Exit_Proc
