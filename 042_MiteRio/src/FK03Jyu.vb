@@ -168,8 +168,8 @@ Public Module FK03Jyu
             TOTAL_KIN_from = ""
             TOTAL_KIN_to = ""
             INPMAN = ""
-            ' Both shipping flags True means no shipping filter, but IsNeedBdJoin still joins the
-            ' detail lines.
+            ' Both shipping flags True means no shipping filter, so IsNeedBdJoin does not join the
+            ' detail lines for them.
             SYUKKA_FL_mi = True
             SYUKKA_FL_all = True
             HIN_CD = ""
@@ -189,11 +189,11 @@ Public Module FK03Jyu
         End Sub
         ''' <summary>
         ''' Every filter that names JB must make this return True, or the query refers to a JB alias
-        ''' that was never joined. After Initialize both shipping flags are True, so the detail join
-        ''' is on by default. It then drops headers that have no matching line.
+        ''' that was never joined. After Initialize both shipping flags are True, so no shipping
+        ''' filter applies and the detail join is off by default.
         ''' </summary>
         Function IsNeedBdJoin() As Boolean
-            Return (HIN_CD.Trim <> "" OrElse HIN_NM1_like.Trim <> "" OrElse BIKOU_like.Trim <> "" OrElse SYUKKA_FL_mi OrElse SYUKKA_FL_all OrElse NOUKI_YMD_from.Trim <> "" OrElse NOUKI_YMD_to.Trim <> "" OrElse MARK_on <> MARK_off)
+            Return (HIN_CD.Trim <> "" OrElse HIN_NM1_like.Trim <> "" OrElse BIKOU_like.Trim <> "" OrElse SYUKKA_FL_mi <> SYUKKA_FL_all OrElse NOUKI_YMD_from.Trim <> "" OrElse NOUKI_YMD_to.Trim <> "" OrElse MARK_on <> MARK_off)
 
         End Function
     End Structure
@@ -379,8 +379,8 @@ Public Module FK03Jyu
             PO_DataList.Clear()
             '抽出条件設定
             With m_JokenFk03Jyu
-                ' Initialize leaves both shipping flags True, so the detail join applies. An order
-                ' without qualifying lines is not returned.
+                ' Initialize leaves both shipping flags True, so no detail join is needed. An order
+                ' without detail lines is still returned.
                 .Initialize()
                 .JYU_NO_from = PI_JyuNo
                 .JYU_NO_to = PI_JyuNo
