@@ -99,7 +99,7 @@ Partial Public Class FRM_DR06_001
 
             'コメント用にフォント設定
             m_fntBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Or Drawing.FontStyle.Bold)
-            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Xor Drawing.FontStyle.Bold)
+            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style And Not Drawing.FontStyle.Bold)
 
             'キー項目クリア
             m_nDataNo = 0
