@@ -195,6 +195,7 @@ Public Class FRM_F33_001
         ' While a drop-down is open, keys belong to it, so F1 does not start a search.
         If GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
         If Not Me.Enabled Then Exit Sub                     ' 使用不可なら処理しない
+        If m_mode = MyMode.InitErr Then Exit Sub            ' 初期時エラーなら処理しない
 
         Select Case e.KeyCode
 
