@@ -278,6 +278,7 @@ Public Class FRM_F33_003
         Dim TitleRow As Integer = 0
         Dim DataClm As Integer = 0
         Dim frmSyori As FRM_COM09_001 = Nothing
+        Dim EP As OfficeOpenXml.ExcelPackage = Nothing
 
 
         Try
@@ -321,7 +322,7 @@ Public Class FRM_F33_003
             ' the export then fails.
             Com05_IniSet(gstrMyPgIniFullPath, "ロット情報変更処理", "XlsPath", xlFilePath)
 
-            Dim EP As New OfficeOpenXml.ExcelPackage(FI)
+            EP = New OfficeOpenXml.ExcelPackage(FI)
 
             Dim ew As OfficeOpenXml.ExcelWorksheet
             ew = EP.Workbook.Worksheets.Add("ロット情報変更処理")
@@ -450,6 +451,10 @@ Public Class FRM_F33_003
                 If Not (frmSyori Is Nothing) Then
                     frmSyori.Close()
                     frmSyori = Nothing
+                End If
+                If Not (EP Is Nothing) Then
+                    EP.Dispose()
+                    EP = Nothing
                 End If
             Catch ex As Exception
 
