@@ -162,9 +162,10 @@ Module LotDataModule
                         strSQL.AppendLine("SELECT ")
                         strSQL.AppendLine("R33.LOT_RENBAN, ")
                         strSQL.AppendLine("R33.LOT_NO, ")
-                        ' Every code other than '1' and '7' gets the third label.
+                        ' Every code other than '1', '5' and '7' gets the last label.
                         strSQL.AppendLine("CASE R31.DEN_BNR_CD  ")
                         strSQL.AppendLine("WHEN '1' THEN '仕入'  ")
+                        strSQL.AppendLine("WHEN '5' THEN '売上'  ")
                         strSQL.AppendLine("WHEN '7' THEN '入出庫' ")
                         strSQL.AppendLine("ELSE '生産' END AS DEN_BNR_NM, ")
 
@@ -231,7 +232,7 @@ Module LotDataModule
                                 strSQL.AppendLine("R31.HIN_CD ='" & EscapeSql(.SearchItemCode) & "' AND ")
                             End If
                             If .LotNoAimai <> "" Then
-                                strSQL.AppendLine("R31.LOT_NO LIKE '%" & EscapeSql(.LotNoAimai) & "%' AND ")
+                                strSQL.AppendLine("R33.LOT_NO LIKE '%" & EscapeSql(.LotNoAimai) & "%' AND ")
                             End If
                         End With
                         ' Closes the WHERE clause after the optional filters.
