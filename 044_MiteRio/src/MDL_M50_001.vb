@@ -129,6 +129,7 @@ Module MDL_M50_001
                 ' lngRet is the affected row count. Any count other than 1 leads to an insert.
                 If lngRet <> 1 Then
                     'レコード追加
+                    sql.Length = 0
                     sql.AppendLine("INSERT INTO M53_SOUKO_HIN (")
                     sql.AppendLine(" KAISYA_CD, ")
                     sql.AppendLine(" SOUKO_CD, ")
@@ -249,8 +250,8 @@ Module MDL_M50_001
             sql.AppendLine(" IsNull(M53.SAITEI_ZAI, 0) AS SAITEI_ZAI, ")
             sql.AppendLine(" IsNull(M53.TEKISEI_ZAI, 0) AS TEKISEI_ZAI, ")
             sql.AppendLine(" IsNull(M53.SAIDAI_ZAI, 0) AS SAIDAI_ZAI, ")
-            sql.AppendLine(" IsNull(M53.TRK_YMD, '') AS TRK_YMD, ")
-            sql.AppendLine(" IsNull(M53.MNT_YMD, '') AS MNT_YMD, ")
+            sql.AppendLine(" M53.TRK_YMD AS TRK_YMD, ")
+            sql.AppendLine(" M53.MNT_YMD AS MNT_YMD, ")
             sql.AppendLine(" IsNull(M53.INPMAN, '') AS INPMAN, ")
             sql.AppendLine(" IsNull(M53.CNTER, 0) AS CNTER, ")
             sql.AppendLine(" IsNull(M50.SOUKO_RM, '') AS SOUKO_RM, ")
@@ -331,8 +332,12 @@ Module MDL_M50_001
             PO_Struct.SAIDAI_ZAI = .Item("SAIDAI_ZAI")
             ' Dates are kept as invariant-format text "yyyy/MM/dd HH:mm:ss" so they read back the
             ' same under any culture.
-            PO_Struct.TRK_YMD = CDate(.Item("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
-            PO_Struct.MNT_YMD = CDate(.Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            If Not IsDBNull(.Item("TRK_YMD")) Then
+                PO_Struct.TRK_YMD = CDate(.Item("TRK_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            End If
+            If Not IsDBNull(.Item("MNT_YMD")) Then
+                PO_Struct.MNT_YMD = CDate(.Item("MNT_YMD")).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            End If
             PO_Struct.INPMAN = .Item("INPMAN")
             PO_Struct.CNTER = .Item("CNTER")
         End With
