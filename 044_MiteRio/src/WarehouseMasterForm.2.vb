@@ -259,9 +259,9 @@ PROC_EXIT:
                 ' Registration time, update time, input user and update count are never typed.
                 SetCellState(spdMaster.ActiveSheet, PI_FirstRow, para_File001_Yubin_Idx_START, PI_LastRow, para_File001_Yubin_Idx_End, genmCellState.UnEditable_Skip)
             Else
-                ' This range starts at column 1, so for a user without add or edit rights on the
-                ' row it also overrides the delete column state set above.
-                SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
+                ' This range starts at column 2, so for a user without add or edit rights on the
+                ' row it leaves the delete column state set above.
+                SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, genmCellState.UnEditable_Skip)
             End If
 
             rtn = 0
@@ -677,8 +677,8 @@ PROC_EXIT:
         ElseIf m_curEditor Is Nothing Then
             ShowEditor(m_curRow, m_curCol)
         Else
-            m_curEditor.Top = spdMaster.Top + area.Top + 2
-            m_curEditor.Left = spdMaster.Left + area.Left + 2
+            m_curEditor.Top = area.Top + 2
+            m_curEditor.Left = area.Left + 2
             m_curEditor.Width = area.Width - 4
             m_curEditor.Height = area.Height - 4
         End If
