@@ -440,14 +440,16 @@ Partial Public Class WarehouseMasterForm
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             RtnMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod.ReflectedType.ToString & vbCrLf & st.GetMethod.Name
         Finally
-            '自身と子画面を押下不可解除
-            Me.Enabled = True
+            If Rtn <> 0 Then
+                '自身と子画面を押下不可解除
+                Me.Enabled = True
 
-            'カーソルを元に戻す
-            Me.Cursor = Cursors.Default
+                'カーソルを元に戻す
+                Me.Cursor = Cursors.Default
 
-            'アニメーション非表示
-            Ani_ProgressRev1.EndDsp()
+                'アニメーション非表示
+                Ani_ProgressRev1.EndDsp()
+            End If
 
             If RtnMsg <> "" Then
                 MessageBox.Show(RtnMsg, "倉庫登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -474,6 +476,7 @@ Partial Public Class WarehouseMasterForm
             e.Result = -255
 
             '条件初期化
+            Me.Invoke(New MethodInvoker(Sub()
             With m_clsSouko.m_Joken
                 .Initialize()
 
@@ -498,6 +501,7 @@ Partial Public Class WarehouseMasterForm
 
                 End If
             End With
+                                        End Sub))
 
 
             '一覧を取得
