@@ -390,6 +390,7 @@ Partial Public Class WarehouseMasterForm
     Dim ds As DataSet = Nothing
     Dim iRowPos As Integer
     Dim intRtn As Integer = -255
+    Dim excel As OfficeOpenXml.ExcelPackage = Nothing
 
     Try
       PO_ErrMsg = ""
@@ -418,7 +419,7 @@ Partial Public Class WarehouseMasterForm
         fi = New System.IO.FileInfo(PI_FileNm)
       End If
 
-      Dim excel As New OfficeOpenXml.ExcelPackage(fi)
+      excel = New OfficeOpenXml.ExcelPackage(fi)
       Dim sheet As OfficeOpenXml.ExcelWorksheet = excel.Workbook.Worksheets.Add("Sheet1")
 
       ' Row 1 holds the headers, and EPPlus indexes rows and columns from 1, hence cColumn + 1.
@@ -493,6 +494,9 @@ Partial Public Class WarehouseMasterForm
       If ds IsNot Nothing Then
         ds.Dispose()
         ds = Nothing
+      End If
+      If excel IsNot Nothing Then
+        excel.Dispose()
       End If
     End Try
     Return intRtn
