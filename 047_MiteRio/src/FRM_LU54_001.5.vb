@@ -210,6 +210,7 @@ Partial Public Class FRM_LU54_001
                     Case Else  'NG
                         ' On a read error ReadPgHandle has already shown its own message box
                         ' before returning.
+                        strErrMsg = ""
                         Exit Sub
                 End Select
             Loop
