@@ -565,6 +565,9 @@ Public Class FRM_LS43_001
 
             ' The grid stays hidden unless both the search and the display succeed.
             spd1.Visible = False
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+            SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
+            m_mode = MyMode.Init
 
             '入力チェック
             If FncErrCheck() < 0 Then
