@@ -157,7 +157,9 @@ Public Class FRM_LS43_002
             intRtn = SetSyosaiJoken(m_Joken, WW_ErrMsg)
             If intRtn < 0 Then Exit Sub
 
-            Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            End If
             ''chkKaiSheet
             If chkKaiSheet.Checked Then
                 Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "chkKaiSheet", "1")
