@@ -14,7 +14,8 @@ Module MDL_LS43_001
 			' This flag is recomputed on every call, so any value set by the caller is
 			' overwritten. It decides the HAVING clause in GetData_Kikan.
 			If m_Joken.Tyohyo = enmTyohyo.Hin Or m_Joken.Tyohyo = enmTyohyo.HinBnr Or
-				 m_Joken.Tyohyo = enmTyohyo.HinBnrHin Or m_Joken.Tyohyo = enmTyohyo.SirHin Then
+				 m_Joken.Tyohyo = enmTyohyo.HinBnrHin Or m_Joken.Tyohyo = enmTyohyo.SirHin Or
+				 m_Joken.Tyohyo = enmTyohyo.HinSir Or m_Joken.Tyohyo = enmTyohyo.HinLot Then
 				m_Joken.Hyoji_HinType = True
 			Else
 				m_Joken.Hyoji_HinType = False
