@@ -324,7 +324,7 @@ Partial Public Class CollectionMethodForm
         Dim iRow As Integer
 
         Dim MS_FileInfo As System.IO.FileInfo
-        Dim MS_ExcelPackage As OfficeOpenXml.ExcelPackage
+        Dim MS_ExcelPackage As OfficeOpenXml.ExcelPackage = Nothing
         Dim MS_ExcelWorksheet As OfficeOpenXml.ExcelWorksheet
         Dim i As Int32
         Dim j As Int32
@@ -455,6 +455,12 @@ Partial Public Class CollectionMethodForm
             If RtnDs Is Nothing = False Then
                 RtnDs.Dispose()
                 RtnDs = Nothing
+            End If
+
+            'ブック解放
+            If MS_ExcelPackage Is Nothing = False Then
+                MS_ExcelPackage.Dispose()
+                MS_ExcelPackage = Nothing
             End If
 
 
