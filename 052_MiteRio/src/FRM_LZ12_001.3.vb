@@ -211,7 +211,9 @@ NEXT_LOOP:
             'VIEW制御
             spdMain.Sheets(0).Visible = False
             ' Index 1 is the first added sheet, which exists only when at least one pair was kept.
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             nRet = 0
 
@@ -650,6 +652,7 @@ PROC_EXIT:
         Finally
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
 
