@@ -208,11 +208,9 @@ Partial Public Class FRM_LZ12_001
 
                 .Cell("**入出庫先", 0, L_R).Value = "【繰越】"
 
-                ' Carried-forward balances use a fixed whole-number format instead of the shared
-                ' quantity and weight formats used on the other rows.
-                .Cell("**残高数量", 0, L_R).Attr.Format = "#,##0"
+                .Cell("**残高数量", 0, L_R).Attr.Format = gstrFmtSurSyosuDisp
                 .Cell("**残高数量", 0, L_R).Value = m_hinKei.StartZan
-                .Cell("**残高重量", 0, L_R).Attr.Format = "#,##0"
+                .Cell("**残高重量", 0, L_R).Attr.Format = gstrFmtJurSyosuDisp
                 .Cell("**残高重量", 0, L_R).Value = m_hinKei.StartZanJur
 
             End With
