@@ -57,6 +57,7 @@ Partial Public Class FRM_LZ12_001
             Me.SoukoRm = ""
             Me.HinCd = ""
             Me.HinNm = ""
+            Me.HinKm = ""
             Me.Kikaku = ""
             Me.HinRm = ""
             Me.SirSur = 0D
