@@ -166,10 +166,10 @@ Module MDL_LZ12_001
                 ' (3), then transfer-out and via rows (4).
                 SbLog.AppendLine("ORDER BY ZK.SOUKO_CD, ZK.HIN_CD, ZK.YMD, ZK.SORT_KEY, ZK.DEN_NO, ZK.LINE_NO")
             Else
-                ' In this mode HIN_KM is the sort key after the warehouse and HIN_CD is not sorted
-                ' at all. Items that share a HIN_KM therefore have their rows ordered only by date
+                ' In this mode HIN_KM is the sort key after the warehouse, followed by HIN_CD.
+                ' Items that share a HIN_KM therefore keep their rows apart, each ordered by date
                 ' and the later keys.
-                SbLog.AppendLine("ORDER BY ZK.SOUKO_CD, ZK.HIN_KM, ZK.YMD, ZK.SORT_KEY, ZK.DEN_NO, ZK.LINE_NO")
+                SbLog.AppendLine("ORDER BY ZK.SOUKO_CD, ZK.HIN_KM, ZK.HIN_CD, ZK.YMD, ZK.SORT_KEY, ZK.DEN_NO, ZK.LINE_NO")
             End If
 
             ' A negative result is taken as failure. The return value then stays -255 and
@@ -1084,12 +1084,12 @@ Module MDL_LZ12_001
         SbLog.AppendLine(" INNER JOIN M50_SOUKO AS SO ON " & _
                          " SO.SOUKO_CD = H.IDOSOUKO_CD AND " & _
                          "SO.KAISYA_CD = '" & gstrKaiCd & "' ")
-        ' These INNER JOINs drop any row whose source or destination warehouse has no master row.
-        ' The outgoing half uses LEFT JOINs and keeps such rows.
-        SbLog.AppendLine(" INNER JOIN M50_SOUKO AS SO_SYU ON " & _
+        ' Like the outgoing half, these LEFT JOINs keep rows whose source or destination warehouse
+        ' has no master row.
+        SbLog.AppendLine(" LEFT JOIN M50_SOUKO AS SO_SYU ON " & _
                          " SO_SYU.SOUKO_CD = H.SYUSOUKO_CD AND " & _
                          "SO_SYU.KAISYA_CD = '" & gstrKaiCd & "' ")
-        SbLog.AppendLine(" INNER JOIN M50_SOUKO AS SO_NYU ON " & _
+        SbLog.AppendLine(" LEFT JOIN M50_SOUKO AS SO_NYU ON " & _
                          " SO_NYU.SOUKO_CD = H.NYUSOUKO_CD AND " & _
                          "SO_NYU.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -1110,9 +1110,8 @@ Module MDL_LZ12_001
 
 
         If m_Joken.SoukoCd <> "" Then
-            ' The warehouse filter tests the source warehouse, while the row is reported under
-            ' IDOSOUKO_CD.
-            SbLog.AppendLine(" H.SYUSOUKO_CD = '" & Com06_ForSql(m_Joken.SoukoCd, False) & "' AND")
+            ' The warehouse filter tests IDOSOUKO_CD, the warehouse the row is reported under.
+            SbLog.AppendLine(" H.IDOSOUKO_CD = '" & Com06_ForSql(m_Joken.SoukoCd, False) & "' AND")
         End If
 
         If m_Joken.SokJigyouCd <> "" Then
@@ -1243,7 +1242,7 @@ Module MDL_LZ12_001
         SbLog.AppendLine(" (H.DEN_YMD BETWEEN '" & Com06_ForSql(m_Joken.KikanFr, False) & "' AND '" & Com06_ForSql(m_Joken.KikanTo, False) & "') AND")
 
         If m_Joken.SoukoCd <> "" Then
-            SbLog.AppendLine(" H.SYUSOUKO_CD = '" & Com06_ForSql(m_Joken.SoukoCd, False) & "' AND")
+            SbLog.AppendLine(" H.IDOSOUKO_CD = '" & Com06_ForSql(m_Joken.SoukoCd, False) & "' AND")
         End If
 
         If m_Joken.SokJigyouCd <> "" Then
@@ -1313,10 +1312,10 @@ Module MDL_LZ12_001
             SbLog.AppendLine(" IsNull((IsNull(ST.JUR, 0) + IsNull(B.JUR, 0)),0) AS START_ZAN_JUR, ")
 
 
-            ' The closing figures come from C alone, the movements from after gunyZAIKO_KAISI_YMD
+            ' The closing figures are ST plus C, the movements from after gunyZAIKO_KAISI_YMD
             ' through KikanTo.
-            SbLog.AppendLine(" IsNull(C.SUR, 0) AS END_ZAN_SUR, ")
-            SbLog.AppendLine(" IsNull(C.JUR, 0) AS END_ZAN_JUR, ")
+            SbLog.AppendLine(" IsNull((IsNull(ST.SUR, 0) + IsNull(C.SUR, 0)),0) AS END_ZAN_SUR, ")
+            SbLog.AppendLine(" IsNull((IsNull(ST.JUR, 0) + IsNull(C.JUR, 0)),0) AS END_ZAN_JUR, ")
 
             ' RUI_*_FR repeats B, and RUI_*_TO below repeats C, so callers get the raw cumulative
             ' sums as well as the balances.
@@ -1339,11 +1338,11 @@ Module MDL_LZ12_001
 
 
             ' The comparison is against 0 here, not against a genmZaikoKjn member. Value 0 filters
-            ' MAIN on INOUT_YMD but filters SubMakeSql_Rui on DEN_YMD.
+            ' MAIN on DEN_YMD, as SubMakeSql_Rui does.
             If gunyZAIKO_KJN = 0 Then
-                SbLog.AppendLine("  INOUT_YMD <= '" & Com06_ForSql(m_Joken.KikanTo, False) & "' AND ")
-            Else
                 SbLog.AppendLine("  DEN_YMD <= '" & Com06_ForSql(m_Joken.KikanTo, False) & "' AND ")
+            Else
+                SbLog.AppendLine("  INOUT_YMD <= '" & Com06_ForSql(m_Joken.KikanTo, False) & "' AND ")
             End If
             SbLog.AppendLine("  KAISYA_CD= '" & gstrKaiCd & "' ")
             SbLog.AppendLine(" ) AS MAIN ")
@@ -1433,7 +1432,7 @@ Module MDL_LZ12_001
 
                 SbLog.AppendLine("ORDER BY MAIN.SOUKO_CD, MAIN.HIN_CD ")
             Else
-                SbLog.AppendLine("ORDER BY MAIN.SOUKO_CD, HN.HIN_KM ")
+                SbLog.AppendLine("ORDER BY MAIN.SOUKO_CD, HN.HIN_KM, MAIN.HIN_CD ")
             End If
 
             ' A negative result is taken as failure, and the return value stays -255.
