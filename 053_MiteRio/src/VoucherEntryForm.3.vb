@@ -422,9 +422,9 @@ Partial Public Class VoucherEntryForm
             ' 分割科目表示区分・分割科目仕訳タイプの取得 -----------------------------
             sBunKmkDisp = enmBunKmkDisp.None
             sBunKmkType = enmBunKmkType.None
-            ' Unlike the checks above, this code is compared without Trim. Any padding makes it
-            ' match no case, which leaves both settings at None.
-            Select Case _voucherBanners(g_nDenBnrIdx).AccountList(g_nKmkLstIdx).DENKU_CD
+            ' Like the checks above, this code is compared after Trim. A code that matches no
+            ' case leaves both settings at None.
+            Select Case _voucherBanners(g_nDenBnrIdx).AccountList(g_nKmkLstIdx).DENKU_CD.Trim
                 ' The codes listed here get split account display on the debit side. The other
                 ' codes keep None, which SetBunKmkVisible receives as the display setting.
                 Case "610", "680", "61W", "61X" '20150116
