@@ -51,7 +51,11 @@ Public Class LotInfoForm
     Private Sub FRM_LZ15_002_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         Dim WE_LotInfo As LotInfo
-        ' Only the first entry is shown, so the lookup must have added at least one.
+        ' Only the first entry is shown; the form closes when the lookup added none.
+        If Me.ListLotInfo.Count = 0 Then
+            Me.Close()
+            Exit Sub
+        End If
         WE_LotInfo = Me.ListLotInfo(0)
 
         Me.SlipBannerName.Text = WE_LotInfo.DEN_BNR_NM '伝票
