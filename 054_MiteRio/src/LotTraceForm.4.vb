@@ -438,7 +438,9 @@ Partial Public Class LotTraceForm
                     ' No remaining row continues the chain, so this recursion starts a new chain
                     ' from the next row. Unless it fails, the inner call runs until the table is
                     ' empty, so this loop then stops. Each such break adds one level of recursion.
+                    Dim intRowCnt As Integer = m_dtMain.Rows.Count
                     Call CreateTreeView(PI_TreeView)
+                    If m_dtMain.Rows.Count = intRowCnt Then Exit While
                 End If
             End While
 
@@ -706,6 +708,11 @@ Partial Public Class LotTraceForm
 
                 Case radTrace_Tree.Checked
                     'ツリーの再描画(一旦削除)
+                    If LotTreeView IsNot Nothing Then
+                        For intFC = 0 To LotTreeView.Length - 1
+                            If LotTreeView(intFC) IsNot Nothing Then LotTreeView(intFC).Dispose()
+                        Next
+                    End If
                     pnlTree.Controls.Clear()
 
                     '新しいツリーを作成
