@@ -431,6 +431,10 @@ Partial Public Class LotTraceForm
             wMsg = ex.Message & ControlChars.CrLf & ControlChars.CrLf
             wMsg &= st.GetMethod.ReflectedType.ToString & ControlChars.CrLf & st.GetMethod.Name
 
+        Finally
+            If wMsg <> "" Then
+                MessageBox.Show(wMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -479,10 +483,11 @@ Partial Public Class LotTraceForm
                     ' The node Name holds "kind,seq". Kind 1 opens purchase entry, 5 sales entry,
                     ' 7 stock in/out entry, and any other kind production entry. For example,
                     ' "5,123" opens D11 with 123 as its last argument.
+                    If tmpTreeV.SelectedNode Is Nothing Then Exit Try
                     Dim tagInfoAry() As String = tmpTreeV.SelectedNode.Name.Split(","c)
+                    If tagInfoAry.Length < 2 Then Exit Try
                     wtagKbn = tagInfoAry(0)
                     wtagSeq = CInt(tagInfoAry(1))
-                    If tagInfoAry.Length = 0 Then Exit Try
                     Select Case wtagKbn
                         Case "1"
 
