@@ -112,7 +112,7 @@ Module LotTraceQueries
                     Exit Function
                 Case Com01Def.Com01Err.Inv
                     PO_ErrMsg = "対象のﾃﾞｰﾀはありません"
-                    FncGetSqlPrdMeisai = 15
+                    Return 15
             End Select
             '------------------------------------
             '進捗状況おもて面 1明細分カウントアップ 
