@@ -238,15 +238,18 @@ Partial Public Class SalesPerformanceForm
             If PrintCommon(False, strTmpMsg) < 0 Then Exit Sub
 
             Dim frm As FRM_COM01_Preview = New FRM_COM01_Preview("売上実績表", gstrMyTmpDirNm + "\売上実績表", strTmp)
-            frm.SetDocument(XlsxReport1.GetDocument("売上実績表"))
-            If chkPreview.Checked = True Then
-                frm.ShowDialog(Me)
-            Else
-                frm.PrintDirect()
-            End If
-            ' Disposed after both preview and direct print.
-            frm.Dispose()
-            frm = Nothing
+            Try
+                frm.SetDocument(XlsxReport1.GetDocument("売上実績表"))
+                If chkPreview.Checked = True Then
+                    frm.ShowDialog(Me)
+                Else
+                    frm.PrintDirect()
+                End If
+            Finally
+                ' Disposed after both preview and direct print.
+                frm.Dispose()
+                frm = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace()
