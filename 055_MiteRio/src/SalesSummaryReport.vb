@@ -467,10 +467,10 @@ Module SalesSummaryReport
 
         ' A bound of only spaces counts as empty; otherwise the value goes into the SQL untrimmed.
         If m_Joken.TitleCdFr.Trim <> "" Then
-            PO_Joken.Append(" H.TOKSK_CD >= '" & SqlText(m_Joken.TitleCdFr) & "' AND ")
+            PO_Joken.Append(" H.SEQSK_CD >= '" & SqlText(m_Joken.TitleCdFr) & "' AND ")
         End If
         If m_Joken.TitleCdTo.Trim <> "" Then
-            PO_Joken.Append(" H.TOKSK_CD <= '" & SqlText(m_Joken.TitleCdTo) & "' AND ")
+            PO_Joken.Append(" H.SEQSK_CD <= '" & SqlText(m_Joken.TitleCdTo) & "' AND ")
         End If
 
     End Sub

@@ -38,7 +38,7 @@ Public Class LU43Tests
     Public Sub Search_SumsSalesAndReturnsPerCustomer()
         For Each sql As String In New String() {
                 "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, CNTER) VALUES ('0001', 'ZT43', 'ZT43', 'ZT Customer', 'ZTCus', 0)",
-                "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, KEIJO_FL, JIGYOU_CD, CNTER) VALUES ('0001', 990043, 990043, '20261210', 'ZT43', 1, '', 0)",
+                "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, SEQSK_CD, KEIJO_FL, JIGYOU_CD, CNTER) VALUES ('0001', 990043, 990043, '20261210', 'ZT43', 'ZT43', 1, '', 0)",
                 "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, ZEIOFF, GEN_ZEIOFF, CNTER) VALUES ('0001', 990043, 1, 1, '510', 'ZT01', 'Valve', 10, 1000, 600, 0)",
                 "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, ZEIOFF, GEN_ZEIOFF, CNTER) VALUES ('0001', 990043, 2, 2, '511', 'ZT01', 'Valve', -2, -200, -120, 0)"}
             Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0))
