@@ -206,7 +206,6 @@ Partial Module DepositJournalLoader
 
                 If CStr(WkRow.Item("SIRSK_CD")).Trim <> GrpKey.TORISK_CD OrElse _
                       CInt(WkRow.Item("TAX_PROC_FL")) <> GrpKey.TAX_PROC_FL OrElse _
-                      CStr(WkRow.Item("M32_BUGYO_TORISK")).Trim <> GrpKey.TOKSK_BUGYO_TORISK OrElse _
                       CStr(WkRow.Item("M28_BUGYO_BMN")).Trim <> GrpKey.BUKA_BUGYO_BMN Then
                     '伝票番号集計行を設定する。
 
