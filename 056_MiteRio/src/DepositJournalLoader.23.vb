@@ -276,6 +276,7 @@ Partial Module DepositJournalLoader
 
                         If Com05.Com05_PathSeparate(g_sSiwakeTxt_FullPath, strPath, strFile) <> 0 Then
                             PO_ErrMsg = "フルパス文字列の分割に失敗しました。" & vbCrLf & "（フルパス＝" & g_sSiwakeTxt_FullPath & "）"
+                            Exit Try
                         End If
 
                         ' The last dot is searched in the file part only, so dots in folder names
