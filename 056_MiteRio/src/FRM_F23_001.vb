@@ -1612,8 +1612,8 @@ Public Class FRM_F23_001
                 '仕訳データの終了
                 XlsxReport1.Page.Next(True)
                 XlsxReport1.Page.End()
-                XlsxReport1.Report.End()
             Next
+            XlsxReport1.Report.End()
 
             ' プレビュー処理
             Dim oFrmTHPrev As FRM_COM01_Preview = New FRM_COM01_Preview(C_GAMEN_NAME, FK01.gstrMyTmpDirNm & "\" & "奉行仕訳作成", "")
