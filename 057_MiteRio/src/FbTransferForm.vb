@@ -641,6 +641,7 @@ Public Class FbTransferForm
                 If Com05_PathBuild(OutputDirBox.Text, "FB送信データ_" & objFbMyBank.BANK_CD.Trim & _
                  "_" & Format(m_dSyoriTime, "yyMMddHHmmss") & ".txt", strFileFullName) <> 0 Then
                     PO_ErrMsg = "txtファイルのフルパス文字列の生成に失敗しました。"
+                    Exit Try
                 End If
 
                 ' Encoding.Default is the system ANSI code page. The byte length of the kana name
@@ -1043,6 +1044,7 @@ Public Class FbTransferForm
                                 & "処理を行えません。"
                     Exit Try
                 End Try
+                If PO_ErrMsg <> "" Then Exit Try
 
                 For intFbMyKozaCnt As Integer = 0 To objFbMyBank.MyKoza.Count - 1
                     Dim objFbMyKoza As ZenginFileData.AccountGroup = objFbMyBank.MyKoza(intFbMyKozaCnt)
