@@ -224,7 +224,12 @@ Partial Public Class DepositEntryForm
 
             '同時相殺がONの場合
             If m_nLetDoujiSousai Then
-                bHandling = DoujiSousai(strTmpErrMsg)
+                Dim strSousaiErrMsg As String = ""
+                bHandling = DoujiSousai(strSousaiErrMsg)
+                If strTmpErrMsg <> "" AndAlso strSousaiErrMsg <> "" Then
+                    strTmpErrMsg += vbCrLf & vbCrLf
+                End If
+                strTmpErrMsg += strSousaiErrMsg
             End If
 
         Catch ex As Exception
@@ -484,10 +489,11 @@ Partial Public Class DepositEntryForm
                         strArg = strArg & " " & m_DoujiSousai(.DoujiSousaiIdx).SIRSK_CD
                 End Select
             End With
-            Dim prc As Process = Process.Start(m_BgKick_WithWait.ExeFullPath, strArg)
-            m_BgKick_WithWait.IsKickOk = True
-            ' Waiting blocks only the worker thread; the follow-up runs from RunWorkerCompleted.
-            prc.WaitForExit()
+            Using prc As Process = Process.Start(m_BgKick_WithWait.ExeFullPath, strArg)
+                m_BgKick_WithWait.IsKickOk = True
+                ' Waiting blocks only the worker thread; the follow-up runs from RunWorkerCompleted.
+                prc.WaitForExit()
+            End Using
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
         Catch ex As Exception
