@@ -373,6 +373,7 @@ Partial Public Class DepositEntryForm
 
                 If (iRet <> 15) Then
                     MessageBox.Show(sErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    sErrMsg = ""
                 End If
 
             End If
