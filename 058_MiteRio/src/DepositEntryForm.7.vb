@@ -352,7 +352,7 @@ Partial Public Class DepositEntryForm
                 Case "Ctl_GcColorNum"
                     With DirectCast(m_curEditor, Ctl_GcColorNum)
                         bModified = .Modified
-                        dNum = .Value.Value
+                        dNum = .Value.GetValueOrDefault()
                     End With
                 Case "Ctl_GcColorDate"
                     With DirectCast(m_curEditor, Ctl_GcColorDate)
