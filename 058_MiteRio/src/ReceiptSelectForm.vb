@@ -538,7 +538,7 @@ Public Class ReceiptSelectForm
                 .ColumnHeader.Rows(-1).Resizable = False
 
                 '範囲選択に切り替え
-                ResultSpread.SelectionBlockOptions = SelectionBlockOptions.Columns
+                ResultSpread.SelectionBlockOptions = SelectionBlockOptions.Rows
 
                 '入力モードを解除
                 .OperationMode = OperationMode.ExtendedSelect
