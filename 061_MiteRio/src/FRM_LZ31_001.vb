@@ -995,7 +995,7 @@ Public Class FRM_LZ31_001
             ' a single space-separated line for the printed header.
             m_prtJoken.Length = 0
             m_prtJoken.AppendLine("棚卸日: " & Com06_DayFmt(m_Joken.TanaYmd))
-            m_prtJoken.AppendLine("倉庫: " & lblSoukoNm.Text)
+            m_prtJoken.AppendLine("倉庫: " & m_Joken.SoukoRm)
             If m_Joken.LotFl = genmLotFl.Lot Then
                 m_prtJoken.AppendLine("LOT区分: LOT")
             Else
@@ -1023,7 +1023,7 @@ Public Class FRM_LZ31_001
 
             m_prtJoken.AppendLine("商品: " & txtHinCdFr.Text & " " & lblHinRmFr.Text & "～" & txtHinCdTo.Text & " " & lblTokskRmTo.Text)
 
-            If cboTyohyo.SelectedIndex = 0 Then
+            If m_Joken.Tyohyo = TyohyoSyu.TanaMaeList Then
                 strSheetNM = C_XLS_SHEET_NM_TANAMAE
             Else
                 strSheetNM = C_XLS_SHEET_NM_TANA
@@ -1076,11 +1076,11 @@ Public Class FRM_LZ31_001
 
             m_prtJoken.Length = 0
 
-            ' The title text is taken from the combo as it is now, not from m_Joken.
-            m_prtJoken.Append(cboTyohyo.SelectedItem.Text & " ")
+            ' The title text is the combo item of the list type searched (m_Joken.Tyohyo).
+            m_prtJoken.Append(cboTyohyo.Items(CType(m_Joken.Tyohyo, Integer)).Text & " ")
 
             m_prtJoken.Append("棚卸日: " & Com06_DayFmt(m_Joken.TanaYmd))
-            m_prtJoken.Append(" 倉庫: " & lblSoukoNm.Text)
+            m_prtJoken.Append(" 倉庫: " & m_Joken.SoukoRm)
 
             If m_Joken.LotFl = genmLotFl.Lot Then
                 m_prtJoken.Append(" LOT区分: LOT")
@@ -1203,8 +1203,8 @@ Public Class FRM_LZ31_001
                         .Cell("**会社コード", 0, 0).Value = gstrKaiCd
                         .Cell("**会社略名", 0, 0).Value = gstrKaiRyk
                         '倉庫の設定
-                        .Cell("**倉庫コード", 0, 0).Value = txtSoukoCd.Text
-                        .Cell("**倉庫略名", 0, 0).Value = lblSoukoNm.Text
+                        .Cell("**倉庫コード", 0, 0).Value = m_Joken.SoukoCd
+                        .Cell("**倉庫略名", 0, 0).Value = m_Joken.SoukoRm
                         '条件の設定
                         .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
                         '作成日の設定
@@ -1212,7 +1212,7 @@ Public Class FRM_LZ31_001
 
                         'Excel出力時に限り、シートを分割するときに倉庫名をシート名に反映する
                         If PI_ForExcel Then
-                            .Cell("**エクセル出力時改シート名", 0, 0).Value = lblSoukoNm.Text
+                            .Cell("**エクセル出力時改シート名", 0, 0).Value = m_Joken.SoukoRm
                         End If
 
                         '明細の設定
@@ -1349,8 +1349,8 @@ Public Class FRM_LZ31_001
                 .Cell("**会社コード", 0, 0).Value = gstrKaiCd
                 .Cell("**会社略名", 0, 0).Value = gstrKaiRyk
                 '倉庫の設定
-                .Cell("**倉庫コード", 0, 0).Value = txtSoukoCd.Text
-                .Cell("**倉庫略名", 0, 0).Value = lblSoukoNm.Text
+                .Cell("**倉庫コード", 0, 0).Value = m_Joken.SoukoCd
+                .Cell("**倉庫略名", 0, 0).Value = m_Joken.SoukoRm
                 '条件の設定
                 .Cell("**条件", 0, 0).Value = m_prtJoken.ToString
                 '作成日の設定
@@ -1358,7 +1358,7 @@ Public Class FRM_LZ31_001
 
                 'Excel出力時に限り、シートを分割するときに倉庫名をシート名に反映する
                 If PI_MustKaiPage And PI_ReplaceKaiSheetNm Then
-                    .Cell("**エクセル出力時改シート名", 0, 0).Value = lblSoukoNm.Text
+                    .Cell("**エクセル出力時改シート名", 0, 0).Value = m_Joken.SoukoRm
                 End If
 
                 '印刷行をクリア
