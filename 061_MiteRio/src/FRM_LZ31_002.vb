@@ -25,7 +25,12 @@ Public Class FRM_LZ31_002
             lblHinKbnNm4.Text = gstrHIN_KBN4
             lblHinKbnNm5.Text = gstrHIN_KBN5
             'コントロール初期化
-            If Me.InitControl(strMsg) < 0 Then Exit Try
+            If Me.InitControl(strMsg) < 0 Then
+                ' InitControl has already shown its own message.
+                strMsg = ""
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
+                Exit Try
+            End If
 
             'プリンタをセットする
             Dim strDefPrinter As String = ""
