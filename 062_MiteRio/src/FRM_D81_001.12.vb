@@ -238,7 +238,7 @@ Partial Public Class FRM_D81_001
                 If m_GamenKyoka.RowAdd Then
                     nLastRow = nLastRow - m_SpdInfo.DanSuu
                 End If
-                For nRow As Integer = 0 To nLastRow - .DanSuu + 1 Step .DanSuu
+                For nRow As Integer = PI_FirstRow_of_FuriKin + .DanSuu To Math.Min(PI_FirstRow_of_FuriKin + .DanSuu, nLastRow - .DanSuu + 1) Step .DanSuu
                     Dim bDel As Boolean
                     With .Fld(0)
                         bDel = SpdComm.GetCellValue_Boolean(spd1_Main, nRow + .Dan, .Retu)
