@@ -532,12 +532,12 @@ Partial Public Class FRM_D81_001
 
                 '振込払の金額集計
                 With m_ShaNew.Bd(ptn)
-                    ' This runs for every row, including rows marked DelChk. Only 310 and 380
+                    ' Rows marked DelChk are skipped. Only 310 and 380
                     ' count, and positive and negative amounts cancel. For example, 1000 and -1000
                     ' give 0, which the FB check below rejects.
                     Select Case .DENKU_CD
                         Case "310", "380"
-                            FbKin += .KIN
+                            If .DelChk = False Then FbKin += .KIN
                     End Select
                 End With
 
