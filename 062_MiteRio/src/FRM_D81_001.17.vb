@@ -357,7 +357,14 @@ Partial Public Class FRM_D81_001
                 End If
             End If
             If m_nLetDoujiSousai Then
-                bAfterEvent = DoujiSousai(sAfterErrMsg)
+                Dim sSousaiErrMsg As String = ""
+                bAfterEvent = DoujiSousai(sSousaiErrMsg)
+                If sSousaiErrMsg <> "" Then
+                    If sAfterErrMsg <> "" Then
+                        sAfterErrMsg &= vbCrLf & vbCrLf
+                    End If
+                    sAfterErrMsg &= sSousaiErrMsg
+                End If
             End If
 
         Catch oExcept As Exception
