@@ -296,6 +296,7 @@ Partial Public Class FRM_D81_001
 				Set_radShaDenSyuFl(m_Target.SHADEN_SYU_FL)
 				If intRc <> 15 Then
 					MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+					strErrMsg = ""
 				End If
 			End If
 			' Clearing Modified keeps the values filled in here from being treated as user edits.
