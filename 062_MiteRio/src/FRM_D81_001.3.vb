@@ -108,7 +108,7 @@ Partial Public Class FRM_D81_001
                 bChanged = (CType(sender, Ctl_ColorCheck)).Checked
             Case Else                       ' その他コントロール
         End Select
-        If Not chkFbFl.Checked Then
+        If sender Is chkFbFl AndAlso Not chkFbFl.Checked Then
             bChanged = True
         End If
 
