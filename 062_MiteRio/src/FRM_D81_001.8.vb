@@ -497,6 +497,9 @@ Partial Public Class FRM_D81_001
                 lngRet = FK01_CalcSimeYmd(.DEN_YMD, m_Sirsk.SIME_TYPE, _
                                           m_SimeYmdChkArgs.SIME_YMD, _
                                           m_SimeYmdChkArgs.KET_MD, strSimeYmd)
+                If lngRet <> 0 Then
+                    Exit Sub
+                End If
                 .SIME_YMD = strSimeYmd
                 .FB_FL = m_Sirsk.FB_FL
                 .TUKA_CD = m_Sirsk.TUKA_CD
