@@ -321,7 +321,9 @@ Partial Public Class FRM_D81_001
 
         ' Rebuilds the foreign-currency detail from the two total labels and the new rate. CDec
         ' needs both labels to hold numeric text, and txtRate needs a value.
-        SpdAutoAdd_GaikaMeisai(CDec(lblSirGokei_Yen.Text), CDec(lblSirGokei_Gaika.Text), txtRate.Value.Value)
+        If txtRate.Value.HasValue AndAlso IsNumeric(lblSirGokei_Yen.Text) AndAlso IsNumeric(lblSirGokei_Gaika.Text) Then
+            SpdAutoAdd_GaikaMeisai(CDec(lblSirGokei_Yen.Text), CDec(lblSirGokei_Gaika.Text), txtRate.Value.Value)
+        End If
 
         ' Reset so leaving the field again without a change does not rebuild the detail.
         txtRate.Modified = False
