@@ -283,6 +283,7 @@ Public Class SkipSettingsForm
                     pnl1.Visible = True
 
                     txtTanCd.ReadOnly = False
+                    txtTanCd.TabStop = True
                     pnlTanto.Visible = True
                     pnlSkip.Visible = False
 
@@ -385,7 +386,7 @@ Public Class SkipSettingsForm
             SetCheckOnFromList()
 
             ' The form stays disabled until bgWorkerKousin_RunWorkerCompleted re-enables it.
-            bgWorkerKousin.RunWorkerAsync()
+            bgWorkerKousin.RunWorkerAsync(txtTanCd.Text.Trim)
 
         Catch ex As Exception
             Dim st As System.Diagnostics.StackTrace = New System.Diagnostics.StackTrace()
@@ -503,7 +504,7 @@ Public Class SkipSettingsForm
 
             ret = -255
 
-            ret = MDL_C11_001.KousinSkip(txtTanCd.Text.Trim, strErrMsg)
+            ret = MDL_C11_001.KousinSkip(CStr(e.Argument), strErrMsg)
 
             e.Result = ret
 
@@ -514,7 +515,8 @@ Public Class SkipSettingsForm
                    sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, "項目スキップ設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Dim msg As String = strErrMsg
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(msg, "項目スキップ設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
@@ -696,9 +698,9 @@ Public Class SkipSettingsForm
                 If m_skip.Count <> 0 Then
                     For i As Integer = 0 To m_skip.Count - 1
                         Dim item As New ListViewItem
-                        ' The list shows CHECK_FL as loaded. CHECK_FL_New is only written by
-                        ' SetCheckOnFromList.
-                        If m_skip(i).CHECK_FL = "1" Then
+                        ' The list shows CHECK_FL_New: loaded equal to CHECK_FL, then set by
+                        ' SetCheckOnFromList from the checks made in this area.
+                        If m_skip(i).CHECK_FL_New = "1" Then
                             item.Checked = True
                         Else
                             item.Checked = False
