@@ -213,9 +213,8 @@ Partial Module JournalWorkModule
                             '-----------------------------------------------
                             nSiwkGyouCnt += 1
                             ' The same subaccount is passed for both the debit and the credit
-                            ' side. It holds the value from the latest row that set it, and it
-                            ' is not cleared at group start, so it can come from an earlier
-                            ' group.
+                            ' side. It holds the value from the latest row of this group that
+                            ' set it, or the group's supplier subaccount set at group start.
                             SetMiharaiSiwake_Sha_1_Denpyo(g_ShaSiwake(nShaSiwkIdx), grpkey,
                                                           PI_MiharaiKariKmk, strMiharaiKariHjo, PI_MiharaiKasiKmk, strMiharaiKariHjo, decTotalMihaiGaku)
                         End If
@@ -232,6 +231,7 @@ Partial Module JournalWorkModule
                     grpkey.TORISK_CD = CStr(rowSqlRec.Item("SIRSK_CD")).Trim
                     grpkey.TORISK_DAIJIN_HJO = CStr(rowSqlRec.Item("M42_DAIJIN_HJO")).Trim
                     grpkey.BUKA_DAIJIN_BMN = CStr(rowSqlRec.Item("M28_DAIJIN_BMN")).Trim
+                    strMiharaiKariHjo = grpkey.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
 
                     '初期化
                     nSiwkGyouCnt = 0
