@@ -215,7 +215,7 @@ Partial Module JournalWorkModule
             PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_ZEI_FL '貸方税込み区分
             PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KARI_ZEI   '借方消費税額
             PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.KASI_ZEI   '貸方消費税額
-            PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.Summary & """"   '摘要
+            PO_OneLine = PO_OneLine & ",""" & Replace(PI_SiwakeRec.Summary, """", """""") & """"   '摘要
             If IsNumeric(PI_SiwakeRec.KARI_BMN.Trim) = True Then
                 intBuf = CInt(PI_SiwakeRec.KARI_BMN.Trim)
             Else
@@ -231,7 +231,7 @@ Partial Module JournalWorkModule
             PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.FUSEN            '付箋
             ' Empty quoted fields hold the column positions that the importer counts on.
             PO_OneLine = PO_OneLine & ",""" & """"                        'プロジェクトコード
-            PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.DENSI_BUNSYO & """" '付箋本文
+            PO_OneLine = PO_OneLine & ",""" & Replace(PI_SiwakeRec.DENSI_BUNSYO, """", """""") & """" '付箋本文
             PO_OneLine = PO_OneLine & ",""" & """"        '工事番号
             PO_OneLine = PO_OneLine & ",""" & """"        '補助金額
             PO_OneLine = PO_OneLine & ",""" & """"        '取引区分（借方）
@@ -256,7 +256,7 @@ Partial Module JournalWorkModule
             PO_OneLine = PO_OneLine & ","
             PO_OneLine = PO_OneLine & ","
             PO_OneLine = PO_OneLine & ","
-            PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.BillNo & """" '手形番号
+            PO_OneLine = PO_OneLine & ",""" & Replace(PI_SiwakeRec.BillNo, """", """""") & """" '手形番号
             ' Written as its number: None 0, PromissoryNote 1, Kawase 2, Mawari 3.
             PO_OneLine = PO_OneLine & "," & PI_SiwakeRec.TEG_SYUBETU    '手形種別
             ' A blank BillDate writes 0,0,0. Otherwise it must be yyyyMMdd text, split the same
@@ -271,8 +271,8 @@ Partial Module JournalWorkModule
                 PO_OneLine = PO_OneLine & "," & 0           '支払期日日
             End If
             PO_OneLine = PO_OneLine & "," & """" & """"   '採番用手形機関区分
-            PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.TORISK_NM & """"   '採番用手形機関コード
-            PO_OneLine = PO_OneLine & ",""" & PI_SiwakeRec.BANK_NM & """"     '採番用手形機関部支店コード
+            PO_OneLine = PO_OneLine & ",""" & Replace(PI_SiwakeRec.TORISK_NM, """", """""") & """"   '採番用手形機関コード
+            PO_OneLine = PO_OneLine & ",""" & Replace(PI_SiwakeRec.BANK_NM, """", """""") & """"     '採番用手形機関部支店コード
 
             MakeLineString_For_SiwakeTxt = 0
 
