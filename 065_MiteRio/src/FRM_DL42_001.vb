@@ -1001,9 +1001,9 @@ Public Class FRM_DL42_001
                     '２件目以降
                     If drIdx <> 0 Then
                         ' Each line moves the offset by prtHeadRow. With a step of 3 and 14 lines,
-                        ' a new page starts once the offset reaches 42, and the offset then resets
-                        ' to 0.
-                        If rowNo >= prtDetCount * prtHeadRow Then
+                        ' a new page starts once the next offset would reach 42, and the offset
+                        ' then resets to 0.
+                        If rowNo + prtHeadRow >= prtDetCount * prtHeadRow Then
                             Pageno = Pageno + 1
                             MakeNewPage(GaiJyuPrnFl, Pageno, dr)
                             rowNo = 0
