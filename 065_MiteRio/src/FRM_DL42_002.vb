@@ -69,6 +69,7 @@ Public Class FRM_DL42_002
             FK01.FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             'チェック処理
+            If Me.ErrCheck(strMsg) < 0 Then Exit Try
             If Me.SetJoken(strMsg) < 0 Then Exit Try
 
             ' Runs only after SetJoken has updated m_Joken and the output folder entry.
