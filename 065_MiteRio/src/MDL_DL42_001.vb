@@ -325,7 +325,7 @@ Module MDL_DL42_001
             sbSql.AppendLine(" IsNull(TN.GAZO_FILE_NM, '') AS GAZO_FILE_NM, ")
             sbSql.AppendLine(" IsNull(TU.TANKA_KETA, 0) AS TANKA_KETA, ")
             sbSql.AppendLine(" IsNull(TU.KIN_KETA, 0) AS KIN_KETA, ")
-            sbSql.AppendLine(" IsNull(TU.KIN_KETA, 0) AS TUKA_KIGO ")
+            sbSql.AppendLine(" IsNull(TU.TUKA_KIGO, '') AS TUKA_KIGO ")
             sbSql.AppendLine("FROM ")
             sbSql.AppendLine(" D06_JYU_HD AS H ")
             sbSql.AppendLine(" INNER JOIN D07_JYU_BD AS B ON B.JDATA_NO = H.JDATA_NO AND B.KAISYA_CD = '" & gstrKaiCd & "' ")
