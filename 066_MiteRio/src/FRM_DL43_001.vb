@@ -346,7 +346,7 @@ Public Class FRM_DL43_001
             If FncErrCheck() < 0 Then Exit Try
 
             'プログレスバー
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
@@ -450,7 +450,7 @@ Public Class FRM_DL43_001
             End If
 
             If Trim(Me.txtDenNoFr.Text) <> "" And Trim(Me.txtDenNoTo.Text) <> "" Then
-                If Me.txtDenNoFr.Text > Me.txtDenNoTo.Text Then
+                If CInt(Me.txtDenNoFr.Text) > CInt(Me.txtDenNoTo.Text) Then
                     Me.ActiveControl = Me.txtDenNoTo
                     MessageBox.Show("売上Noの範囲指定が不正です", "海外文書(売上)", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Try
@@ -746,9 +746,11 @@ Public Class FRM_DL43_001
             ' 伝票データを出力対象Tableにコピー
             m_dtPrintOn = m_dtDenpyo.Clone
 
+            Dim importedRows As New HashSet(Of Integer)
             For Each rngRow As FarPoint.Win.Spread.Model.CellRange In ranges
                 For i As Integer = 0 To rngRow.RowCount - 1
                     Dim RowIdx As Integer = rngRow.Row + i
+                    If Not importedRows.Add(RowIdx) Then Continue For
                     m_dtPrintOn.ImportRow(m_dtDenpyo.Rows(RowIdx))
                 Next
             Next
@@ -1001,7 +1003,7 @@ Public Class FRM_DL43_001
                 '改ページ制御
                 If i <> 0 Then
                     '改ページ条件：印字済み行数が１ページの明細行数以上の時
-                    If intLineCnt >= intDitailCnt * intMeisaiLines Then
+                    If intLineCnt + intMeisaiLines >= intDitailCnt * intMeisaiLines Then
                         iPage += 1
                         ' Later pages take their header from the current detail row, so every row
                         ' of m_dtMeisai must carry the customer, delivery and slip header columns.
