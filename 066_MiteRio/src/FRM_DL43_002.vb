@@ -484,7 +484,7 @@ Public Class FRM_DL43_002
     Private Sub btnFolder_Click(sender As System.Object, e As System.EventArgs) Handles btnFolder.Click
         Dim sOutDir As String = Me.txtOutDir.Text
 
-        Dim fbDialog As New FolderBrowserDialog
+        Using fbDialog As New FolderBrowserDialog
 
         ' An empty output folder opens the dialog at gstrMyTmpDirNm.
         If sOutDir = "" Then
@@ -501,6 +501,7 @@ Public Class FRM_DL43_002
             sOutDir = fbDialog.SelectedPath.Trim
             Me.txtOutDir.Text = sOutDir
         End If
+        End Using
     End Sub
 
 End Class
