@@ -440,7 +440,7 @@ Module MDL_DL43_001
             ' Digit counts fall back to 0 when the slip's currency has no M65_TUKA row.
             w_sql.AppendLine(" IsNull(TU.TANKA_KETA, 0) AS TANKA_KETA, ")
             w_sql.AppendLine(" IsNull(TU.KIN_KETA, 0) AS KIN_KETA, ")
-            w_sql.AppendLine(" IsNull(TU.KIN_KETA, 0) AS TUKA_KIGO ")
+            w_sql.AppendLine(" IsNull(TU.TUKA_KIGO, '') AS TUKA_KIGO ")
 
             w_sql.AppendLine("FROM ")
             w_sql.AppendLine(" D11_URI_HD AS H ")
