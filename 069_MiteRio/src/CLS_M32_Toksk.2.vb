@@ -249,12 +249,12 @@ Partial Public Class CLS_M32_Toksk '取引先マスタ(FIXL)M32_TOKSK
 
             '注決区分
             If .ChuKetMd <> "" Then
-                strSQL.AppendLine(" TK.CHU_KET_MD = '" & FncSqlStr(.ChuKetMd) & "' AND ")
+                strSQL.AppendLine(" TK.CHUKET_MD = '" & FncSqlStr(.ChuKetMd) & "' AND ")
             End If
 
             '本決区分
             If .HonKetMd <> "" Then
-                strSQL.AppendLine(" TK.CHU_KET_MD = '" & FncSqlStr(.HonKetMd) & "' AND ")
+                strSQL.AppendLine(" TK.HONKET_MD = '" & FncSqlStr(.HonKetMd) & "' AND ")
             End If
 
             '現掛区分
@@ -287,7 +287,7 @@ Partial Public Class CLS_M32_Toksk '取引先マスタ(FIXL)M32_TOKSK
 
             '送付CD
             If .SoufuCd <> "" Then
-                strSQL.AppendLine(" TK.SOFU_CD = '" & FncSqlStr(.SoufuCd) & "' AND ")
+                strSQL.AppendLine(" TK.SOUFU_CD = '" & FncSqlStr(.SoufuCd) & "' AND ")
             End If
 
             '請求書印字
