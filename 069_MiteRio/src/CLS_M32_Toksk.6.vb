@@ -57,7 +57,7 @@ Partial Public Class CLS_M32_Toksk
             End If
 
             '通貨コード
-            If PI_Struct.TUKA_CD = "" Then
+            If Trim$(PI_Struct.TUKA_CD) = "" Then
 
                 strErr = New MstDef.gtypMstErrCheck
                 strErr.SetValue(NameOf(PI_Struct.TUKA_CD), "通貨コードが指定されていません")
