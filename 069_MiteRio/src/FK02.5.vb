@@ -57,11 +57,11 @@ Partial Public Module FK02
             'パラメータが0の場合
             'パラメータが1の場合　事業所コードとの複合条件
             'パラメータが2の場合　事業所コードと倉庫区分の複合条件
-            If PI_ShowDisp = False AndAlso PI_SoukoKbn = -1 Then
+            If PI_ShowDisp = False AndAlso (PI_SoukoKbn = -1 OrElse PI_SoukoCd <> "" OrElse PI_JigyouCd <> "") Then
 
-                ' The code and office filters apply only to a direct lookup with no warehouse
-                ' kind. With PI_SoukoKbn given, a direct lookup ignores PI_SoukoCd and returns the
-                ' lowest-coded warehouse of that kind.
+                ' The code and office filters apply only to a direct lookup. With PI_SoukoKbn
+                ' given, the kind condition below is added to them; with PI_SoukoKbn alone (no
+                ' code, no office), the lookup returns the lowest-coded warehouse of that kind.
                 If PI_JigyouCd.Trim <> "" Then
 
                     '事業所が指定されているときは、事業所との複合条件だが、
