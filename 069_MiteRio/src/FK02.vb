@@ -135,7 +135,7 @@ Partial Public Module FK02
             strSQL = strSQL & " LEFT JOIN M42_SIRSK AS SK ON "
             ' The LEFT JOIN with IsNull keeps customers that have no offset supplier, giving an
             ' empty SOUSAI_SIRSK_RM instead of NULL.
-            strSQL = strSQL & " SK.SIRSK_CD = SQ.SOUSAI_SIRSK_CD AND SK.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
+            strSQL = strSQL & " SK.SIRSK_CD = TK.SOUSAI_SIRSK_CD AND SK.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
 
             '------------------------------------------------------------------------------
             strWhere = "WHERE"
