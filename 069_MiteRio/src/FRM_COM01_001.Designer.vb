@@ -206,7 +206,7 @@ Partial Class FRM_COM01_001
         Me.btnF8.Name = "btnF8"
         Me.btnF8.Size = New System.Drawing.Size(93, 24)
         Me.btnF8.TabIndex = 46
-        Me.btnF8.Text = "修正修正"
+        Me.btnF8.Text = "修正"
         Me.btnF8.UseVisualStyleBackColor = False
         '
         'btnF10
