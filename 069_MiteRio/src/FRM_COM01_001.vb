@@ -146,7 +146,7 @@ Public Class FRM_COM01_001
 
     Protected Sub FRM_FK01_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         '　カスタムコントロールはDroppedDown状態の場合キーイベントイベントを処理しない
-        If Me.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Me.ActiveControl IsNot Nothing AndAlso Me.GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             Exit Sub
         End If
         With e
@@ -158,50 +158,42 @@ Public Class FRM_COM01_001
                         .Handled = True
                         ' Focus moves first so the field being left raises its Leave and
                         ' Validating events before the action runs, as with a mouse click.
-                        btnF5.Focus()
-                        SubF5Syori()
+                        If btnF5.Focus() Then SubF5Syori()
                     End If
                 Case Keys.F6
                     If btnF6.Enabled Then
                         .Handled = True
-                        btnF6.Focus()
-                        SubF6Syori()
+                        If btnF6.Focus() Then SubF6Syori()
                     End If
                 Case Keys.F7
                     If btnF7.Enabled Then
                         .Handled = True
-                        btnF7.Focus()
-                        SubF7Syori()
+                        If btnF7.Focus() Then SubF7Syori()
                     End If
                 Case Keys.F8
                     If btnF8.Enabled Then
                         .Handled = True
-                        btnF8.Focus()
-                        SubF8Syori()
+                        If btnF8.Focus() Then SubF8Syori()
                     End If
                 Case Keys.F9
                     If btnF9.Enabled Then
                         .Handled = True
-                        btnF9.Focus()
-                        SubF9Syori()
+                        If btnF9.Focus() Then SubF9Syori()
                     End If
                 Case Keys.F10
                     If btnF10.Enabled Then
                         .Handled = True
-                        btnF10.Focus()
-                        SubF10Syori()
+                        If btnF10.Focus() Then SubF10Syori()
                     End If
                 Case Keys.F11
                     If btnF11.Enabled Then
                         .Handled = True
-                        btnF11.Focus()
-                        SubF11Syori()
+                        If btnF11.Focus() Then SubF11Syori()
                     End If
                 Case Keys.F12
                     If btnF12.Enabled Then
                         .Handled = True
-                        btnF12.Focus()
-                        SubF12Syori()
+                        If btnF12.Focus() Then SubF12Syori()
                     End If
             End Select
         End With
