@@ -147,10 +147,9 @@ Partial Public Class FRM_DR01_001
 
             '(ボールド/非ボールド)フォントを準備
             m_fntBold = New System.Drawing.Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Or FontStyle.Bold)
-            ' Xor flips the bold bit of the button font, so this font is non-bold only when the
-            ' button font is already bold. If the button font is regular, this gives a bold font
-            ' as well.
-            m_fntUnBold = New System.Drawing.Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Xor FontStyle.Bold)
+            ' And Not clears the bold bit of the button font, so this font is non-bold whether
+            ' the button font is bold or regular.
+            m_fntUnBold = New System.Drawing.Font(btnMoveFirst.Font, btnMoveFirst.Font.Style And Not FontStyle.Bold)
 
             m_nDataNo = 0
             txtMitNo.Text = ""
