@@ -526,7 +526,7 @@ Partial Public Class FRM_FK02_001
 
             '２次取込は取消線なしのみ
             If chkSiborikomi.Visible = True And chkSiborikomi.Checked = True Then
-                Dim strWhere As String = strSQL_Where
+                Dim strWhere As String = ToRowFilter(strSQL_Where)
                 If Not (strWhere = "") Then
                     strWhere = strWhere.Substring(4)
                 End If
@@ -585,6 +585,11 @@ Partial Public Class FRM_FK02_001
         End Try
 
     End Sub
+
+    'SQLの条件句をDataTable.Select用の条件式に変換する
+    Private Function ToRowFilter(ByVal PI_Where As String) As String
+        Return PI_Where.Replace(" COLLATE Japanese_CI_AS_KS", "").Replace("HN.", "").Replace("LOWER( N'", "('").Replace("LOWER(", "(").Replace("LIKE  N'", "LIKE  '")
+    End Function
 
     '成約マスタが無くなったので(FK_JYOKEN存在しないので)
     '摘要マスタで呼び出し
