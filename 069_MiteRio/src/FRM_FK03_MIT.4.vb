@@ -291,7 +291,7 @@ Partial Public Class FRM_FK03_MIT
             iRtn = FK01_FncEntry_PGID(C_MITDSP_PGID, sMyPgId, sMyHandle, sErrMsg, False)
             If iRtn <> 0 Then
                 If iRtn > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" + sMyHandle + "』 が起動されているため、" + vbCrLf + _
+                    sErrMsg = "他の端末で 『" + sMyHandle + "』 が起動されているため、" + vbCrLf + _
                                   "この端末で 『見積参照』 を起動することはできません。"
                 End If
                 Exit Sub
