@@ -116,8 +116,8 @@ Public Class FRM_FK05
             ' 列設定
             '------------------------------
             If Not SpdColumnSetting(PO_ErrMsg) = 0 Then
-                ' Leaving here keeps the return value at -255. The called functions report failure
-                ' only through PO_ErrMsg, and their Integer result is never assigned.
+                ' Leaving here keeps the return value at -255. SpdDataSetting reports failure
+                ' only through PO_ErrMsg, and its Integer result is never assigned.
                 Exit Function
             End If
 
@@ -181,7 +181,7 @@ Public Class FRM_FK05
     '----------------------------------------------------------------------
     ' 機能      : 列データ設定
     '
-    ' 返り値    : 0
+    ' 返り値    : 0：正常終了 , -255：異常終了
     '
     ' 機能説明  : 列データ設定
     '----------------------------------------------------------------------
@@ -288,6 +288,7 @@ Public Class FRM_FK05
             Dim sf As StackFrame = st.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
+            SpdColumnSetting = -255
             Exit Function
         End Try
 
