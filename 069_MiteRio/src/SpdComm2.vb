@@ -527,7 +527,7 @@ Public Module SpdComm2
                         (CurFirstRow + PI_SpdInfo.DanSuu) <= (PI_Sheet.RowCount - PI_SpdInfo.DanSuu) Then
                         ' The upper bound keeps pos + Dan inside the sheet: Dan is at most DanSuu
                         ' - 1, so pos + Dan is at most RowCount - 1.
-                        For pos = CurFirstRow + PI_SpdInfo.DanSuu To PI_Sheet.RowCount - PI_SpdInfo.DanSuu
+                        For pos = CurFirstRow + PI_SpdInfo.DanSuu To PI_Sheet.RowCount - PI_SpdInfo.DanSuu Step PI_SpdInfo.DanSuu
                             For i As Integer = 0 To PI_SpdInfo.FldCnt_Dsp - 1
                                 If PI_Sheet.Rows(pos + PI_SpdInfo.Fld(i).Dan).Visible _
                                 AndAlso PI_Sheet.Columns(PI_SpdInfo.Fld(i).Retu).Visible _
