@@ -590,6 +590,17 @@ Public Class CLS_M08_Tekiyou
             '初期処理
             PO_ErrMsg = ""
 
+            If PI_CanCommit = True Then
+                'コネクション取得失敗
+                iComErr = m_Com01.BeginTrans()
+                If iComErr <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                'BeginTrn関数コールフラグセット
+                bolBegin = True
+            End If
+
             'ロックの取得（内部でリトライ処理有）
             iLockRet = FncLockMyRec(PI_UpdStruct.CD, PO_ErrMsg, PI_UpdStruct.CNTER)
             If iLockRet <> 0 Then
@@ -621,17 +632,6 @@ Public Class CLS_M08_Tekiyou
             strSQL &= "WHERE "
             strSQL &= " TEKI_CD = '" & Replace(PI_UpdStruct.CD, "'", "''") & "' AND "  '摘要コード
             strSQL &= " KAISYA_CD = '" & FK01.gstrKaiCd & "' "     '会社コード
-
-            If PI_CanCommit = True Then
-                'コネクション取得失敗
-                iComErr = m_Com01.BeginTrans()
-                If iComErr <> Com01Def.Com01Err.Ok Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Try
-                End If
-                'BeginTrn関数コールフラグセット
-                bolBegin = True
-            End If
 
             '更新実行
             iComErr = m_Com01.RunSql(strSQL, iRecsu)
