@@ -792,11 +792,11 @@ Public Class CLS_M22_Keisyo
 
             Select Case RetCode
 
-                ' Another terminal holding the row returns -255 with this message. The -115 code
-                ' is not used here.
+                ' Another terminal holding the row returns -115 with this message.
                 Case Com01Def.Com01Err.LockErr
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg += "(敬称マスタ　敬称コード[" & PI_Cd & "])"
+                    FncLockMyRec = -115
                     Exit Try
 
                 Case Com01Def.Com01Err.Ok       '見つかった 
