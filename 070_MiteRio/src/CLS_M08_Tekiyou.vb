@@ -795,7 +795,7 @@ Public Class CLS_M08_Tekiyou
     ''' <param name="PI_Cd">(IN)コード</param>
     ''' <param name="PO_ErrMsg">(OUT)エラーメッセージ</param>
     ''' <param name="PI_OldCnter">(IN)排他処理を行う場合は古いカウンタ値(不明の場合は-1)</param>
-    ''' <returns>0:正常　-1:異常　-100:カウンタ不一致　-150:他の端末により削除済</returns>
+    ''' <returns>0:正常　-1:異常　-100:カウンタ不一致　-115:他の端末で処理中のためロックエラー　-150:他の端末により削除済</returns>
     ''' <remarks></remarks>
     '''=========================================================================
     Public Function FncLockMyRec(ByVal PI_Cd As String,
@@ -848,12 +848,12 @@ Public Class CLS_M08_Tekiyou
                         End If
                     End If
 
-                ' The return value stays at its initial -255 on this path, and FncUpdate passes it
-                ' on unchanged.
+                ' This path returns -115, and FncUpdate passes it on unchanged.
                 Case Com01Def.Com01Err.LockErr
                     '他の端末で処理中のためロックエラー
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg &= "(摘要マスタ　摘要コード[" & PI_Cd & "])"
+                    iIntRet = -115
                     Exit Try
 
                 ' No matching row means the record was removed after the caller read it, which is
