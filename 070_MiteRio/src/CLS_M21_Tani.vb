@@ -705,8 +705,8 @@ Public Class CLS_M21_Tani
                     PO_ErrMsg = "他の端末で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(単位マスタ　単位コード[" & PI_Cd & "])"
 
-                    ' A lock conflict leaves the default -255, so only the message tells it apart
-                    ' from other failures here.
+                    ' A lock conflict returns -115.
+                    FncLockMyRec = -115
                     Exit Function
 
                 ' No row for this code and company means it was deleted after being read. This is
