@@ -650,11 +650,11 @@ Public Class CLS_M49_SoukoBnr
             wRs = New Data.DataSet
             wErr = m_Com01.ExecuteAdapter(wSql, wRs, "")
 
-            ' A lock conflict or any other read failure returns -255 with a message. Only -100 and
-            ' -150 get their own codes.
+            ' A lock conflict returns -115 and any other read failure -255, with a message.
             If wErr = Com01Def.Com01Err.LockErr Then
                 PO_ErrMsg = "他の端末で処理中のため更新できません。"
                 PO_ErrMsg &= "(倉庫分類マスタ　倉庫分類コード[" & PI_Cd & "])"
+                wReturn = -115
                 Exit Try
 
             ElseIf wErr = Com01Def.Com01Err.Ok Then
