@@ -132,6 +132,39 @@ Public Class DL43Tests
     End Sub
 
     <Fact>
+    Public Sub Search_TakesASalesNoRangeWhoseEndHasMoreDigits()
+        AddSale()
+        Using f As New FRM_DL43_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "990430", "1000000"))
+            Assert.Equal(1, Ctl(Of FpSpread)(f, "spdBody").ActiveSheet.RowCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Excel_TwelveDetailsOfThreeLines_GoOnTwoPages()
+        AddSale()
+        For i As Integer = 2 To 12  '品番・品名２を印字する３行明細は１ページ11件
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANKA, KIN, CNTER) VALUES (@kai, 990430, @i, @i, '510', 'ZT43H', 'ZT Gadget', 1, 100, 100, 0)", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@i", i)))
+        Next
+        Using f As New FRM_DL43_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "990430", "990430"))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            sh.AddSelection(0, 0, 1, sh.ColumnCount)
+            Ctl(Of CheckBox)(f, "chkFormat_Packing").Checked = True
+            Ctl(Of CheckBox)(f, "chkFormat_Invoice").Checked = False
+            Ctl(Of CheckBox)(f, "chkPreview").Checked = False
+            Assert.Contains("出力しました", WithMessages(f, Sub() Invoke(f, "SubF11Syori"), Sub(texts) Application.DoEvents()))
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "PACKING LIST(ZT Export Co_伝票No990430).xlsx")))
+            Assert.Contains(pkg.Workbook.Worksheets.SelectMany(Function(ws) ws.Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Value).Trim)), Function(v) v = "Page : 2")
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_RefusesAReversedSalesNoRange()
         Using f As New FRM_DL43_001()
             f.Show()
