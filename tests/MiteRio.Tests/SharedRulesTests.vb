@@ -6,8 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' 伝票処理が頼る共通モジュールの規則：Com07 の丸めと税の分離、MstDef の区分リスト、
-''' FK07 の伝区リスト、FK08 の売上単価の探索順、FK20 の売掛残高。
-''' FK07/FK08/FK20 は SQL Server の代替（127.0.0.1、既定ポート 1433、MSSQL_PORT で変更）に
+''' FK07 の伝区リスト、FK08 の売上単価の探索順、FK20 の売掛残高、FK02 の得意先参照。
+''' FK07/FK08/FK20/FK02 は SQL Server の代替（127.0.0.1、既定ポート 1433、MSSQL_PORT で変更）に
 ''' テスト会社 ZT99 の行を入れて読み、後で消す。FK01 のグローバル変数を使うのでコレクション "FK01"。
 ''' </summary>
 <Collection("FK01")>
@@ -28,7 +28,7 @@ Public Class SharedRulesTests
     End Sub
 
     Private Sub Cleanup()
-        For Each tbl As String In {"C06_DENKU", "M54_TOKSK_HIN_TNK", "M56_T_N_HIN_SUR_TNK", "M63_SEQSK_ZAN", "R11_URINYUKN"}
+        For Each tbl As String In {"C06_DENKU", "M54_TOKSK_HIN_TNK", "M56_T_N_HIN_SUR_TNK", "M63_SEQSK_ZAN", "R11_URINYUKN", "M32_TOKSK", "M42_SIRSK"}
             Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @p0", 0, New SqlParameter("@p0", C_KAISYA)))
         Next
     End Sub
@@ -160,5 +160,17 @@ Public Class SharedRulesTests
         Assert.Equal(0, FK20.GetUrikakeZanGak(SEQ, "20260430", kin, msg))
         Assert.Equal("", msg)
         Assert.Equal(500000D + 110000D - 50000D, kin)
+    End Sub
+
+    <Fact>
+    Public Sub TokskLookup_OffsetSupplierNameIsTheCustomersOwn()
+        ' 得意先 ZTT2 の相殺仕入先は ZTR2、その請求先 ZTT3 の相殺仕入先は ZTR3
+        Insert("M42_SIRSK", "SIRSK_CD, SIRSK_RM", "ZTR2", "自社相殺")
+        Insert("M42_SIRSK", "SIRSK_CD, SIRSK_RM", "ZTR3", "請求先相殺")
+        Insert("M32_TOKSK", "TOKSK_CD, SEQSK_CD, SOUSAI_SIRSK_CD", "ZTT3", "ZTT3", "ZTR3")
+        Insert("M32_TOKSK", "TOKSK_CD, SEQSK_CD, SOUSAI_SIRSK_CD", "ZTT2", "ZTT3", "ZTR2")
+        Assert.Equal(0, FK02.FK02_Search_Toksk("ZTT2", False))
+        Assert.Equal("ZTR2", FK02.gusrFK02_Toksk.SOUSAI_SIRSK_CD)
+        Assert.Equal("自社相殺", FK02.gusrFK02_Toksk.SOUSAI_SIRSK_RM)
     End Sub
 End Class
