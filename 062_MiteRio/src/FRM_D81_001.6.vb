@@ -384,7 +384,7 @@ SET_END:
                 Case "Ctl_GcColorNum"
                     With (CType(m_curEditor, Ctl_GcColorNum))
                         bModified = .Modified
-                        decNum = CType(.Value, Decimal)
+                        decNum = .Value.GetValueOrDefault()
 
                     End With
 
