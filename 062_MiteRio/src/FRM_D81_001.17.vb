@@ -617,14 +617,15 @@ Partial Public Class FRM_D81_001
                         & " " & m_DoujiSousai(m_BgKick_WithWait.DoujiSousaiIdx).TOKSK_CD
             End Select
 
-            Dim objProee As Process = System.Diagnostics.Process.Start( _
+            Using objProee As Process = System.Diagnostics.Process.Start( _
                                                     m_BgKick_WithWait.ExeFullPath, sExeCmdLine)
-            ' IsKickOk is set only after Start returned, and both flags are cleared after the
-            ' exit. The completion handler therefore sees IsEntryOk without IsKickOk when Start
-            ' threw.
-            m_BgKick_WithWait.IsKickOk = True
+                ' IsKickOk is set only after Start returned, and both flags are cleared after the
+                ' exit. The completion handler therefore sees IsEntryOk without IsKickOk when Start
+                ' threw.
+                m_BgKick_WithWait.IsKickOk = True
 
-            objProee.WaitForExit()
+                objProee.WaitForExit()
+            End Using
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
 
