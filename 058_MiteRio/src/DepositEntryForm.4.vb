@@ -117,7 +117,9 @@ Partial Public Class DepositEntryForm
         'データ変更がある場合に
         If txtRate.Modified = True Then
             '明細スプレッドを"自動発行外貨分"で更新
-            SpdAutoAdd_GaikaMeisai(CDec(lblUriGokei_Yen.Text), CDec(lblUriGokei_Gaika.Text), txtRate.Value, txtGaiTesuryo.Value)
+            If txtRate.Value.HasValue AndAlso IsNumeric(lblUriGokei_Yen.Text) AndAlso IsNumeric(lblUriGokei_Gaika.Text) Then
+                SpdAutoAdd_GaikaMeisai(CDec(lblUriGokei_Yen.Text), CDec(lblUriGokei_Gaika.Text), txtRate.Value, txtGaiTesuryo.Value)
+            End If
 
             ' This is cleared so a later Validating with no new change does not rebuild again.
             txtRate.Modified = False
