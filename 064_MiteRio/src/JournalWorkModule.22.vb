@@ -207,6 +207,7 @@ Partial Module JournalWorkModule
                     tGrpKey.TORISK_CD = CStr(row.Item("SIRSK_CD")).Trim
                     tGrpKey.TORISK_DAIJIN_HJO = CStr(row.Item("M42_DAIJIN_HJO")).Trim
                     tGrpKey.BUKA_DAIJIN_BMN = CStr(row.Item("M28_DAIJIN_BMN")).Trim
+                    sGrpMihaKariHjo = tGrpKey.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
                     ' These are reset only after the previous group's balancing entry has been
                     ' written.
                     nGrpRows = 0
@@ -251,8 +252,8 @@ Partial Module JournalWorkModule
                             .KARI_HJO = CStr(row.Item("M24_DAIJIN_HJO")).Trim.PadLeft(4)
                         Else
                             .KARI_HJO = tGrpKey.TORISK_DAIJIN_HJO.Trim.PadLeft(4)
-                            ' The balancing entry uses whichever auxiliary code was last
-                            ' stored by a row before it. This is not cleared at a group break.
+                            ' The balancing entry uses the auxiliary code last stored by a row
+                            ' of its group, or the group's supplier code set at the group break.
                             sGrpMihaKariHjo = .KARI_HJO
                         End If
                     Else
