@@ -76,6 +76,27 @@ Public Class C11Tests
         Assert.Equal(45, Count("SUM(CHECK_FL)", " AND DEN_BNR_CD = '0'"))
     End Sub
 
+    ''' <summary>分類を替えて戻っても付けたチェックが一覧に残り、更新でそのまま書かれる</summary>
+    <Fact>
+    Public Sub Update_KeepsTheChecksOfAnAreaLeftAndComeBackTo()
+        Using f As SkipSettingsForm = Open()
+            Invoke(f, "btnAllCheck_Click", Nothing, EventArgs.Empty)
+            Ctl(Of RadioButton)(f, "radBunruiSir").Checked = True
+            Ctl(Of RadioButton)(f, "radBunruiHtu").Checked = True
+            Assert.True(Ctl(Of ListView)(f, "lstView").Items.Cast(Of ListViewItem).All(Function(it) it.Checked))
+            Dim bw = CType(f.GetType().GetProperty("bgWorkerKousin", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
+                Sub(texts)
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Do
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop While (bw.IsBusy OrElse Not f.Enabled) AndAlso sw.Elapsed.TotalSeconds < 20
+                End Sub))
+        End Using
+        Assert.Equal(45, Count("SUM(CHECK_FL)", " AND DEN_BNR_CD = '0'"))
+    End Sub
+
     <Fact>
     Public Sub Delete_RemovesTheStaffSettingsOnlyWhenConfirmed()
         For Each v As String In New String() {"'0', 'ZT_A', 1, 1", "'1', 'ZT_B', 1, 0"}
