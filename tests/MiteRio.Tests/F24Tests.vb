@@ -108,4 +108,29 @@ Public Class F24Tests
         Assert.Equal("2", c33("TEKIYOU_URI").ToString.Trim)
     End Sub
 
+    ''' <summary>摘要の " は "" と重ねて書き、仕訳テキストの列をずらさない</summary>
+    <Fact>
+    Public Sub F5_DoublesAQuoteInTheSummary()
+        Sql("UPDATE D11_URI_HD SET TEKI_NM1 = @t WHERE KAISYA_CD = @kai AND DATA_NO = @no", New SqlParameter("@t", "Z3""TEKI"), New SqlParameter("@no", C_DATA_NO))
+        Dim txt As String = Path.Combine(m_dir, "daijin.txt")
+        Using f As New FRM_F24_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd_Fr").Text = "20991201"
+            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd_To").Text = "20991231"
+            Ctl(Of ComboBox)(f, "cboUriTenkiKbn").SelectedIndex = 1
+            Ctl(Of ComboBox)(f, "cboUriTekiyou").SelectedIndex = 2
+            Ctl(Of TextBox)(f, "txtFilePath").Text = txt
+            WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
+                Sub(texts)
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Do While texts.Count = 0 AndAlso sw.Elapsed.TotalSeconds < 60
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop
+                End Sub)
+        End Using
+        Assert.Contains(",""Z3""""TEKI"",", File.ReadAllLines(txt).Single())
+    End Sub
+
 End Class
