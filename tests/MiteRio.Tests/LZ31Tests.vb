@@ -103,6 +103,25 @@ Public Class LZ31Tests
         Assert.Contains("7", cellsX)
     End Sub
 
+    ''' <summary>集計のあとで倉庫欄を書き換えて印刷しても、帳票の倉庫は集計した倉庫</summary>
+    <Fact>
+    Public Sub Print_ShowsTheSearchedWarehouse_NotTheEditedBox()
+        AddStock()
+        Using f As New FRM_LZ31_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "ZT3"))
+            Ctl(Of Ctl_GcCdBox)(f, "txtSoukoCd").Text = "ZT9"
+            Ctl(Of CheckBox)(f, "chkPreview").Checked = True
+            Assert.Equal({"(preview)"}, WithMessagesAndPreviews(f, Sub() Invoke(f, "SubF10Syori")))
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Directory.GetFiles(m_dir, "*.xlsx").Single()))
+            Dim cellsX As List(Of String) = pkg.Workbook.Worksheets(1).Cells.Where(Function(c) c.Value IsNot Nothing).Select(Function(c) CStr(c.Value).Trim).ToList()
+            Assert.Contains("ZT3", cellsX)
+            Assert.DoesNotContain("ZT9", cellsX)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Search_RefusesWithoutWarehouse()
         Using f As New FRM_LZ31_001()
