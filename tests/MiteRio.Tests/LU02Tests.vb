@@ -41,7 +41,7 @@ Public Class LU02Tests
     End Sub
 
     Protected Overrides Sub Cleanup()
-        For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "D71_NYUKN_HD", "D72_NYUKN_BD", "C16_OPERATION_LOG", "C15_UNYO"}
+        For Each tbl As String In New String() {"C06_DENKU", "M32_TOKSK", "D71_NYUKN_HD", "D72_NYUKN_BD", "C16_OPERATION_LOG", "C15_UNYO", "WLU02_NYUKN_KESI"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
         Next
     End Sub
@@ -60,6 +60,22 @@ Public Class LU02Tests
             Assert.Equal(2, denNos.Where(Function(t) t = "990281").Count())
             Assert.DoesNotContain("990282", denNos)
             Assert.Equal(3000D, CDec(sh.Cells(sh.RowCount - 1, 12).Value))
+        End Using
+    End Sub
+
+    ''' <summary>消込残合計表：明細２行（1,000＋2,000、消込なし）の入金の消込残は 3,000 で、行の数だけ重ならない</summary>
+    <Fact>
+    Public Sub Search_KesiZanGokei_CountsEachReceiptOnce()
+        Using f As New FRM_LU02_001()
+            f.Show()
+            Application.DoEvents()
+            Invoke(f, "JokenSelectChanged", "消込残合計表")
+            Ctl(Of Ctl_GcCdBox)(f, "txtSeqskCd").Text = "Z28A"
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+
+            '列 6 が消込残、最後の行が総合計
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Assert.Equal(3000D, CDec(sh.Cells(sh.RowCount - 1, 6).Value))
         End Using
     End Sub
 
