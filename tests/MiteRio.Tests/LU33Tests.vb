@@ -43,6 +43,9 @@ Public Class LU33Tests
 
     Protected Overrides Sub Cleanup()
         For Each s As String In New String() {"DELETE FROM R11_URINYUKN WHERE KAISYA_CD = @kai AND SEQSK_CD = 'ZTM01'",
+                                              "DELETE FROM R21_SIRSHA WHERE KAISYA_CD = @kai AND SIHSK_CD = 'ZTS01'",
+                                              "DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = @kai AND SIHSK_CD = 'ZTS01'",
+                                              "DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = 'ZTS01'",
                                               "DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @kai AND SEQSK_CD = 'ZTM01'",
                                               "DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZTM01'",
                                               "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
@@ -52,7 +55,8 @@ Public Class LU33Tests
     End Sub
 
     ''' <summary>画面を開いて 2098/12 の請求先 ZTM01 を集計し、PI_After を呼ぶ。開いたメッセージとプレビューの数を返す</summary>
-    Private Function Run(ByVal PI_After As Action(Of MonthlyLedgerForm), ByRef PO_Previews As Integer) As List(Of String)
+    Private Function Run(ByVal PI_After As Action(Of MonthlyLedgerForm), ByRef PO_Previews As Integer,
+                         Optional ByVal PI_Tyohyo As Integer = 0, Optional ByVal PI_Cd As String = "ZTM01") As List(Of String)
         Dim msgs As New List(Of String)
         Dim previews As Integer = 0
         Using f As New MonthlyLedgerForm()
@@ -79,11 +83,11 @@ Public Class LU33Tests
                 t.Start()
                 f.Show()
                 Application.DoEvents()
-                Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = 0
+                Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = PI_Tyohyo
                 Ctl(Of Ctl_GcColorDate)(f, "txtKikanFr").Text = "20981201"
                 Ctl(Of Ctl_GcColorDate)(f, "txtKikanTo").Text = "20981231"
-                Ctl(Of Control)(f, "txtCdFr").Text = "ZTM01"
-                Ctl(Of Control)(f, "txtCdTo").Text = "ZTM01"
+                Ctl(Of Control)(f, "txtCdFr").Text = PI_Cd
+                Ctl(Of Control)(f, "txtCdTo").Text = PI_Cd
                 Ctl(Of CheckBox)(f, "chkPreview").Checked = True
                 Ctl(Of Button)(f, "btnSearch").PerformClick()
                 Application.DoEvents()
@@ -108,6 +112,27 @@ Public Class LU33Tests
         Assert.Equal("前残////50,000", rows(0))
         Assert.Equal("2098/12/2098/12/01～2098/12/31/110,000/30,000/130,000", rows(1))
         Assert.Equal("合計//110,000/30,000/130,000", rows(2))
+    End Sub
+
+    ''' <summary>買掛の月次元帳：支払先 ZTS01（開始残高 50,000・2098/12 の仕入 100,000＋税 10,000 と税のある支払 30,000＋税 3,000）の支払は税込で、残高と合う</summary>
+    <Fact>
+    Public Sub Search_Payables_PaymentsIncludeTheirTax()
+        Ins("M42_SIRSK", "SIRSK_CD,SIHSK_CD,SIRSK_NM1,SIRSK_RM,SIYO_KBN,GENKAKE_FL,JIGYOU_CD,CNTER", "ZTS01", "ZTS01", "支払先ZTS01", "略ZTS01", 1, 1, "0001", 0)
+        Ins("M64_SIHSK_ZAN", "SIHSK_CD,ST_KAZN_YMD,ST_KAZN_KIN,CNTER", "ZTS01", "20260331", 50000D, 0)
+        For Each r As Object() In New Object()() {New Object() {"110", "1", 933311, 100000D, 10000D}, New Object() {"310", "3", 933312, -30000D, -3000D}}
+            Ins("R21_SIRSHA", "DEN_YMD,SIHSK_CD,SIRSK_CD,DENKU_CD,DEN_BNR_CD,KEIJO_FL,DATA_NO,ZEIOFF,ZEI,IKKATUZEI,JIGYOU_CD",
+                "20981210", "ZTS01", "ZTS01", r(0), r(1), 1, r(2), r(3), r(4), r(4), "0001")
+        Next
+        Dim rows As New List(Of String)
+        Dim n As Integer
+        Assert.Empty(Run(Sub(f)
+                             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+                             For r As Integer = 0 To sh.RowCount - 1
+                                 rows.Add(String.Join("/", Enumerable.Range(2, 5).Select(Function(c) sh.Cells(r, c).Text.Trim)))
+                             Next
+                         End Sub, n, 1, "ZTS01"))
+        '月・期間・仕入（税込）・支払（税込）・残高
+        Assert.Equal("2098/12/2098/12/01～2098/12/31/110,000/33,000/127,000", rows(1))
     End Sub
 
     <Fact>
