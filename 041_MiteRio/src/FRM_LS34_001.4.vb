@@ -202,9 +202,11 @@ NextLoop:
                 ' included.
                 spdMain.Sheets(SheetIdx).FrozenTrailingRowCount = 2
             Next
-            spdMain.Sheets(0).Visible = False
-            ' Sheet 0 is the template and is hidden. Index 1 is the first supplier sheet.
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.Sheets(0).Visible = False
+                ' Sheet 0 is the template and is hidden. Index 1 is the first supplier sheet.
+                spdMain.ActiveSheetIndex = 1
+            End If
             ShowData_S = 0
             Exit Function
         Catch ex As Exception
