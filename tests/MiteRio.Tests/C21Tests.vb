@@ -91,4 +91,23 @@ Public Class C21Tests
         Assert.Equal("20291231", rows.Rows(n - 2)("END_YMD").ToString.Trim)
         Assert.Equal({"ZT", "20300101", "99991231"}, {rows.Rows(n - 1)("NENGO").ToString.Trim, rows.Rows(n - 1)("START_YMD").ToString.Trim, rows.Rows(n - 1)("END_YMD").ToString.Trim})
     End Sub
+
+    ''' <summary>先頭行（明治）の削除チェックを付けて外すと、エラーにならず先頭行の開始日が最小日、次の行の開始日が先頭行の終了日の翌日になること</summary>
+    <Fact>
+    Public Sub DelCheck_TickedAndUntickedOnTheFirstRow_SetsTheStartDates()
+        Using f As New FRM_C21_001()
+            f.Show()
+            WaitIdle(f)
+            Dim spd As FpSpread = Ctl(Of FpSpread)(f, "spdMaster")
+            Dim sh As SheetView = spd.ActiveSheet
+            Dim nextStart As String = sh.Cells(1, 3).Text
+            Assert.Empty(WithMessages(f, Sub()
+                                             For Each v As Boolean In {True, False}
+                                                 sh.Cells(0, 1).Value = v
+                                                 Invoke(f, "spdMaster_ButtonClicked", spd, New EditorNotifyEventArgs(Nothing, Nothing, 0, 1))
+                                             Next
+                                         End Sub, Sub(t) Application.DoEvents()))
+            Assert.Equal({"0001/01/01", nextStart}, {sh.Cells(0, 3).Text, sh.Cells(1, 3).Text})
+        End Using
+    End Sub
 End Class

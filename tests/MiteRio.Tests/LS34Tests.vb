@@ -161,4 +161,27 @@ Public Class LS34Tests
         Assert.Contains(vals, Function(v) v.Contains("支払先: ZTP34"))
     End Sub
 
+    ''' <summary>エクセル（F11）の条件に税表示も書かれること</summary>
+    <Fact>
+    Public Sub F11_WritesTheTaxDisplayWithTheConditions()
+        Dim previews As Integer
+        Assert.Empty(Run(Sub(f) f.btnF11.PerformClick(), previews))
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "未払金元帳.xlsx")))
+            Assert.Contains(pkg.Workbook.Worksheets.SelectMany(Function(ws) ws.Cells.Where(Function(c) c.Value IsNot Nothing)), Function(c) c.Text.Contains("税表示: "))
+        End Using
+    End Sub
+
+    ''' <summary>集計のあと仕入先別出力に切り替えて印刷（F10）しても、集計したとおり支払先別の繰越行が出ること</summary>
+    <Fact>
+    Public Sub F10_AfterTickingSupplierOutput_PrintsTheLedgerAsSearched()
+        Dim previews As Integer
+        Assert.Empty(Run(Sub(f)
+                             Ctl(Of CheckBox)(f, "chkSirsk_Out").Checked = True
+                             f.btnF10.PerformClick()
+                         End Sub, previews))
+        Using pkg As New ExcelPackage(New FileInfo(Directory.GetFiles(m_dir, "*.xlsx").Single()))
+            Assert.Contains(pkg.Workbook.Worksheets.SelectMany(Function(ws) ws.Cells.Where(Function(c) c.Value IsNot Nothing)), Function(c) c.Text.Trim = "【繰越】")
+        End Using
+    End Sub
+
 End Class
