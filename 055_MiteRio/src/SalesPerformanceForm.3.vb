@@ -138,6 +138,9 @@ Partial Public Class SalesPerformanceForm
             ' The grid is hidden while it is filled. Only the success path shows it again, so
             ' after an error or cancel it stays hidden.
             Me.SpreadView.Visible = False
+            SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+            SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.OutOfUse)
+            m_mode = MyMode.Init
 
             If FncErrCheck() < 0 Then
                 Exit Sub
