@@ -59,6 +59,25 @@ Public Class LU43Tests
     End Sub
 
     <Fact>
+    Public Sub Search_ByRequestingPartyTakesTheCodeRangeOnThePartyCode()
+        '得意先 ZT44 の売上を請求先 ZT43 にまとめる：請求先別の範囲 ZT43 で出る
+        For Each sql As String In New String() {
+                "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, SEQSK_CD, TOKSK_NM1, TOKSK_RM, CNTER) VALUES ('0001', 'ZT43', 'ZT43', 'ZT Party', 'ZTPty', 0)",
+                "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD, SEQSK_CD, KEIJO_FL, JIGYOU_CD, CNTER) VALUES ('0001', 990043, 990043, '20261210', 'ZT44', 'ZT43', 1, '', 0)",
+                "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, ZEIOFF, GEN_ZEIOFF, CNTER) VALUES ('0001', 990043, 1, 1, '510', 'ZT01', 'Valve', 10, 1000, 600, 0)"}
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0))
+        Next
+        Using f As New SalesPerformanceForm()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "20261201", "20261231"))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "SpreadView").ActiveSheet
+            Assert.Equal("ZT43", sh.Cells(0, 0).Text.Trim)
+            Assert.Equal("1,000", sh.Cells(1, 2).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_RefusesAReversedPeriod()
         Using f As New SalesPerformanceForm()
             f.Show()
