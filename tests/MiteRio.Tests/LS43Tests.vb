@@ -55,6 +55,29 @@ Public Class LS43Tests
     End Sub
 
     <Fact>
+    Public Sub Search_ProductThenSupplierKeepsAGroupWithQuantityAndNoAmount()
+        For Each sql As String In New String() {
+                "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, CNTER) VALUES ('0001', 'ZT43', 'ZT Supplier', 'ZTSup', 0)",
+                "INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, KEIJO_FL, SIR_DEN_TYPE_FL, HAIFU_SUMI_FL, JIGYOU_CD, CNTER) VALUES ('0001', 990043, 990043, '20261210', 'ZT43', 1, 0, 0, '', 0)",
+                "INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, JUR, ZEIOFF, G_TANKA_FL, CNTER) VALUES ('0001', 990043, 1, 1, '110', 'ZT01', 'Valve', 5, 0, 0, '', 0)"}
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0))
+        Next
+        Using f As New FRM_LS43_001()
+            f.Show()
+            Application.DoEvents()
+            '商品・仕入先別：金額 0・数量 5 の商品 ZT01 の組も出る
+            Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = 4
+            Ctl(Of Control)(f, "txtKikanFr").Text = "20261201"
+            Ctl(Of Control)(f, "txtKikanTo").Text = "20261231"
+            Ctl(Of Control)(f, "txtTitleCdFr").Text = "ZT43"
+            Ctl(Of Control)(f, "txtTitleCdTo").Text = "ZT43"
+            Ctl(Of CheckBox)(f, "chkKikanSiyo").Checked = False
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(t) Application.DoEvents()))
+            Assert.Equal("ZT01", Ctl(Of FpSpread)(f, "spd1").ActiveSheet.Cells(0, 0).Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_RefusesAReversedPeriod()
         Using f As New FRM_LS43_001()
             f.Show()
