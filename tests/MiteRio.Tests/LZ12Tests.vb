@@ -20,6 +20,9 @@ Public Class LZ12Tests
         For Each tbl As String In New String() {"D32_SIR_BD", "D31_SIR_HD", "D12_URI_BD", "D11_URI_HD"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = '0001' AND DATA_NO IN (992201, 992202)", 0)
         Next
+        FK01.gcnnMain.RunSql("DELETE FROM D42_NYUSYU_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 992203", 0)
+        FK01.gcnnMain.RunSql("DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 992203", 0)
+        FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = '0001' AND SOUKO_CD IN ('ZT12V', 'ZT12D')", 0)
         FK01.gcnnMain.RunSql("DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'ZT12H'", 0)
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'ZT12H'", 0)
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = '0001' AND SIRSK_CD = 'ZT12S'", 0)
@@ -72,6 +75,33 @@ Public Class LZ12Tests
             Dim rows As String() = Enumerable.Range(0, sh.RowCount).Select(Function(r) String.Join("|", Enumerable.Range(0, 18).Select(Function(c) sh.Cells(r, c).Text.Trim))).ToArray
             Assert.Equal({"||||【繰越】||||||||||||0|0", "2098/12/05|992201|1|仕入110|Ｚ仕入先||0||800.00|P|10|0|||||10|0",
                           "2098/12/10|992202|1|売上510|Ｚ得意先||0||1,500.00|P|||7|0|||3|0", "||||＊　Ｚ台帳品計　＊||||||10|0|7|0|0|0|3|0"}, rows)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Search_OfAViaWarehouseListsTheTransferPassingThroughIt()
+        '本社倉庫から ZT12D へ ZT12V 経由で 4 個（12/05 出荷、12/08 着）：ZT12V の台帳に経由入・経由出が出る
+        For Each sql As String In New String() {
+                "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SOUKO_CD, SIYO_KBN, TANI_NM) VALUES ('0001', 'ZT12H', 'ZT12H', 'Ｚ台帳品', 1, '0001', 1, '個')",
+                "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, JIGYOU_CD, SIYO_KBN) VALUES ('0001', 'ZT12V', 'Ｚ経由', 'Ｚ経由', '0001', 1), ('0001', 'ZT12D', 'Ｚ移動先', 'Ｚ移動先', '0001', 1)",
+                "INSERT INTO D41_NYUSYU_HD (KAISYA_CD, DATA_NO, DEN_NO, DENKU_CD, DEN_YMD, SYUSOUKO_CD, NYUSOUKO_CD, IDOSOUKO_CD, OUT_YMD, IN_YMD) VALUES ('0001', 992203, 992203, '710', '20981205', '0001', 'ZT12D', 'ZT12V', '20981205', '20981208')",
+                "INSERT INTO D42_NYUSYU_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, SOUKO_CD, SUR, TANKA, G_TANKA_FL) VALUES ('0001', 992203, 1, 1, '710', 'ZT12H', '0001', 4, 800, 'P')",
+                "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DEN_YMD, INOUT_YMD, DENKU_CD, SUR, JUR, ZEIOFF)" &
+                " VALUES ('0001', 'ZT12V', 'ZT12H', '7', 992203, 1, '20981205', '20981205', '710', 4, 0, 3200), ('0001', 'ZT12V', 'ZT12H', '7', 992203, 1, '20981205', '20981208', '710', -4, 0, -3200)"}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(sql, 0)))
+        Next
+        Using f As New FRM_LZ12_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtKikanFr").Text = "20981201"
+            Ctl(Of Control)(f, "txtKikanTo").Text = "20981231"
+            Ctl(Of Control)(f, "txtSoukoCd").Text = "ZT12V"
+            Ctl(Of Control)(f, "txtHinCdFr").Text = "ZT12H"
+            Ctl(Of Control)(f, "txtHinCdTo").Text = "ZT12H"
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(t) Application.DoEvents()))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Assert.Equal("Ｚ経由_Ｚ台帳品", sh.SheetName)
+            Assert.Equal({"【繰越】", "経由入(本社倉庫→Ｚ移動先)", "経由出(本社倉庫→Ｚ移動先)", "＊　Ｚ台帳品計　＊"}, Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 4).Text.Trim).ToArray)
         End Using
     End Sub
 End Class
