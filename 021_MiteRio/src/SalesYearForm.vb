@@ -227,7 +227,7 @@ Public Class SalesYearForm
     ''' <remarks></remarks>
     Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer _
                                    , ByVal PI_LastRow As Integer _
-                                   , ByVal PO_ErrMsg As String) As Integer
+                                   , ByRef PO_ErrMsg As String) As Integer
 
         Const THIS_METHOD_NAME As String = "SetSpdCellLock"
 
