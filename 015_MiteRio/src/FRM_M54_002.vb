@@ -496,7 +496,7 @@ Public Class FRM_M54_002
                             If Not DT.Rows(iRow).IsNull(strField) Then
                                 ' Text values are trimmed and enclosed. Only a CR+LF pair becomes
                                 ' a space, so a lone CR or LF stays in the value.
-                                strWkList = strWkList & PI_Kakomi & Strings.Replace(Trim(DT.Rows(iRow).Item(strField)), vbNewLine, " ") & PI_Kakomi
+                                strWkList = strWkList & PI_Kakomi & Strings.Replace(Strings.Replace(Trim(DT.Rows(iRow).Item(strField)), vbNewLine, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                             Else
                                 strWkList = strWkList & PI_Kakomi & PI_Kakomi
                             End If
