@@ -25,6 +25,7 @@ Public Class LS02Tests
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN (990021, 990022)", 0, New SqlParameter("@kai", C_KAI))
         Next
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD = 'ZT02'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD LIKE 'ZS02%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -74,6 +75,28 @@ Public Class LS02Tests
             Application.DoEvents()
             Assert.Contains("仕入日の範囲指定が不正です", Search(f, "20261231", "20261201"))
             Assert.False(Ctl(Of FpSpread)(f, "spdMain").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Search_GivesTwoWarehousesOfOneShortNameASheetEach()
+        '倉庫別（既定の帳票）：倉庫 ZS02A・ZS02B は略名が同じ
+        For Each sql As String In New String() {
+                "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, CNTER) VALUES (@kai, 'ZT02', 'ZT Import', 'ZTImp', 0)",
+                "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SIYO_KBN) VALUES (@kai, 'ZS02A', 'ZS Store', 'ZSStore', 1)",
+                "INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SIYO_KBN) VALUES (@kai, 'ZS02B', 'ZS Store', 'ZSStore', 1)",
+                "INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, KEIJO_FL, SIR_DEN_TYPE_FL, HAIFU_SUMI_FL, CNTER) VALUES (@kai, 990021, 990021, '20261210', 'ZT02', 1, 0, 1, 0)",
+                "INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, ZEIOFF, HAIFU_KIN_KANZEI, HAIFU_KIN_SYOKEIHI, SOUKO_CD, CNTER) VALUES (@kai, 990021, 1, 1, 'ZT01', 'Valve', 10, 100, 1000, 150, 120, 'ZS02A', 0)",
+                "INSERT INTO D32_SIR_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, SUR, TANKA, ZEIOFF, HAIFU_KIN_KANZEI, HAIFU_KIN_SYOKEIHI, SOUKO_CD, CNTER) VALUES (@kai, 990021, 2, 2, 'ZT02', 'Pipe', 5, 100, 500, 0, 50, 'ZS02B', 0)"}
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI)))
+        Next
+        Using f As New FRM_LS02_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "20261201", "20261231"))
+            Dim shs As SheetView() = Ctl(Of FpSpread)(f, "spdMain").Sheets.Cast(Of SheetView).Where(Function(x) x.Visible).ToArray
+            Assert.Equal({"ZSStore", "ZSStore(ZS02B)"}, shs.Select(Function(x) x.SheetName).ToArray)
+            Assert.Equal("ZT02", shs(1).Cells(0, 2).Text)
         End Using
     End Sub
 End Class
