@@ -69,4 +69,20 @@ Public Class LU13Tests
         Assert.Contains(msgs, Function(m) m IsNot Nothing AndAlso m.StartsWith("最終締切後に伝票更新している請求先があります"))
         Assert.Equal("20261020", KakuteiYmd("ZT13A"))
     End Sub
+
+    <Fact>
+    Public Sub Kakuteizumi_DoubleClick_RollsBackToThePreviousClosingDay()
+        '締日 10 日・25 日で 2026/11/10 に確定済の請求先を確定済一覧（FRM_LU13_002）でダブルクリックし「はい」：前回締日 10/25 に戻る
+        FK01.gcnnMain.RunSql("UPDATE M32_TOKSK SET SIME_YMD1 = 10, SIME_YMD2 = 25, SEIQ_KAKUTEI_YMD = '20261110' WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZT13A'", 0, New SqlParameter("@kai", C_KAI))
+        Using f As New FRM_LU13_002()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtSeqskCd_Fr").Text = "ZT13A"
+            Ctl(Of Control)(f, "txtSeqskCd_To").Text = "ZT13A"
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(texts) Application.DoEvents()))
+            WithMessages(f, Sub() Invoke(f, "spdMain_CellDoubleClick", Nothing, New CellClickEventArgs(Nothing, 0, 0, 0, 0, MouseButtons.Left, False, False)),
+                         Sub(texts) Application.DoEvents(), DialogResult.Yes)
+        End Using
+        Assert.Equal("20261025", KakuteiYmd("ZT13A"))
+    End Sub
 End Class
