@@ -70,4 +70,30 @@ Public Class M62Tests
         Assert.Equal("ZT Parts", row("HIN_SYU_NM").ToString.Trim)
         Assert.Equal("ZTP", row("HIN_SYU_RM").ToString.Trim)
     End Sub
+
+    <Fact>
+    Public Sub F5_WithoutAddRights_WritesTheChangedLastRow()
+        '追加の権限だけ無い担当者（空行は足されない）が最後の行の名称を変えて登録する
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO M62_HIN_SYU (KAISYA_CD, HIN_SYU_CD, HIN_SYU_NM, HIN_SYU_RM, HIN_SYU_BNR, SIYO_JYU, SIYO_URI, SIYO_HTU, SIYO_SIR, SIYO_NSK, SIYO_PRD, CNTER, TRK_YMD, MNT_YMD) " &
+            "VALUES ('0001', 'ZT9', 'ZT Old', 'ZTO', 1, 1, 1, 1, 1, 1, 1, 0, GETDATE(), GETDATE())", 0))
+        Dim kbn As FieldInfo = GetType(FK01).GetField("m_intKyokaKbn", BindingFlags.Static Or BindingFlags.NonPublic)
+        Dim saved As Object = kbn.GetValue(Nothing)
+        kbn.SetValue(Nothing, 511 And Not 4)
+        Try
+            Using f As New FRM_M62_001()
+                f.Show()
+                WaitIdle(f)
+                Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet
+                Assert.Equal("ZT9", sh.Cells(sh.RowCount - 1, 2).Text)
+                EditCell(f, sh.RowCount - 1, 5, "ZT New")
+                Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(texts) WaitIdle(f)))
+            End Using
+        Finally
+            kbn.SetValue(Nothing, saved)
+        End Try
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT HIN_SYU_NM FROM M62_HIN_SYU WHERE KAISYA_CD = '0001' AND HIN_SYU_CD = 'ZT9'", ds, "M62")
+        Assert.Equal("ZT New", ds.Tables("M62").Rows(0)(0).ToString.Trim)
+    End Sub
 End Class
