@@ -117,10 +117,12 @@ Module MDL_LS41_003
 
                         End While
 
+                        ' Table names in a DataSet must be unique, so a BNR_NM already taken by
+                        ' another group gets its code appended.
+                        If PO_ds.Tables.Contains(strBnrNm) Then
+                            strBnrNm = strBnrNm & "(" & strBefBnrCd & ")"
+                        End If
                         tblTmp.TableName = strBnrNm
-                        ' Table names in a DataSet must be unique, so each group needs a distinct
-                        ' BNR_NM. A repeated name makes Add throw, and the Catch returns the
-                        ' error.
                         PO_ds.Tables.Add(tblTmp)
                         ' Steps back one row because Next i advances again. Without this, the
                         ' first row of the next group would be skipped. VB evaluates the For bound
