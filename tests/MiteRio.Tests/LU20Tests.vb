@@ -57,6 +57,27 @@ Public Class LU20Tests
         End Using
     End Sub
 
+    Private Shared Sub AddCustomer(ByVal PI_TntCd As String)
+        For Each sql As String In New String() {
+                "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, TOKSK_KM, EIG_TNT_CD, CNTER) VALUES (@kai, 'ZT20', 'ZT Retail', 'ZTRet', 'ZT', @tnt, 0)",
+                "INSERT INTO R13_KAISYU_YOTEI (KAISYA_CD, SEQSK_CD, SIME_YMD, KAISYU_YMD, KAISYU_SYU_FL, KAISYU_KIN, DATA_NO, CNTER) VALUES (@kai, 'ZT20', '20261130', '20261220', 1, 1000, 1, 0)"}
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@tnt", PI_TntCd)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Search_ByRep_CustomerWithoutARepInTheMaster()
+        AddCustomer("")
+        Using f As New FRM_LU20_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = 2      '主担当者別回収予定日・請求先コード順
+            Assert.Empty(Search(f, "ZT20", "ZT20"))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Assert.Contains(Enumerable.Range(0, sh.RowCount), Function(i) sh.Cells(i, 3).Text.Trim = "ZT20")
+        End Using
+    End Sub
+
     <Fact>
     Public Sub Search_RefusesAReversedCustomerRange()
         Using f As New FRM_LU20_001()
