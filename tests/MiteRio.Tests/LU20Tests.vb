@@ -66,6 +66,18 @@ Public Class LU20Tests
     End Sub
 
     <Fact>
+    Public Sub Search_NothingFoundAfterASearch_PrintIsOutOfUse()
+        AddCustomer("9999")
+        Using f As New FRM_LU20_001()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Search(f, "ZT20", "ZT20"))
+            Assert.Contains("集計結果は０件でした。", Search(f, "ZT29", "ZT29"))
+            Assert.False(Ctl(Of Button)(f, "btnF10").Enabled)      '印刷
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_ByRep_CustomerWithoutARepInTheMaster()
         AddCustomer("")
         Using f As New FRM_LU20_001()
