@@ -66,6 +66,23 @@ Public Class LS41Tests
     End Sub
 
     <Fact>
+    Public Sub Search_TrendByBuyer_NoPurchases_SaysNoData()
+        Dim f As FRM_LS41_001 = Nothing
+        WithMessages(Nothing, Sub() f = New FRM_LS41_001(), Sub(texts)
+                                                              End Sub)
+        Using f
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = 1     '推移表
+            Ctl(Of Ctl_GcColorCombo)(f, "cboSort").SelectedIndex = 2       '仕入先担当者・仕入先コード順
+            Ctl(Of Ctl_GcColorDate)(f, "txtKikanFr").Value = New Date(2034, 10, 1)
+            Ctl(Of Ctl_GcColorDate)(f, "txtKikanTo").Value = New Date(2034, 12, 1)
+            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(texts) Application.DoEvents())
+            Assert.Equal({"集計結果は０件でした。"}, msgs.Where(Function(m) Not String.IsNullOrEmpty(m)).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Juni_FrozenColumnHidden_AmountColumnsFollowUnderTheirHeaders()
         Dim dt As New DataTable
         For Each nm As String In New String() {"JUNI", "GRP_CD", "GRP_RM", "KIKAKU", "KOUMOKU_SEL", "KOUSEIHI", "RUIKEIHI", "NOBIRITU", "KOUMOKU_ZEN", "KOUMOKU_HOJO"}
