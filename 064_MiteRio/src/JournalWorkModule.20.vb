@@ -281,10 +281,9 @@ Partial Module JournalWorkModule
                         End Select
                     Else
                         .KARI_HJO = rowSqlRec.Item("C84_KARI_HJO")
-                        ' When the subaccount comes from the fixed setting, only category 311
-                        ' is kept out of the closing-line subaccount. Category 381 is
-                        ' remembered here.
-                        If Not CStr(rowSqlRec.Item("DENKU_CD")).Trim = "311" Then
+                        ' When the subaccount comes from the fixed setting, categories 311
+                        ' and 381 are kept out of the closing-line subaccount, as above.
+                        If Not (CStr(rowSqlRec.Item("DENKU_CD")).Trim = "311" OrElse CStr(rowSqlRec.Item("DENKU_CD")).Trim = "381") Then
                             strMiharaiKariHjo = .KARI_HJO
                         End If
                     End If
