@@ -681,7 +681,7 @@ Partial Public Class FRM_FK03_JYU_MEI
             ' return leaves its message in sMsg.
             If iRtn <> 0 Then
                 If iRtn > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" & strExeID & "』 が起動されているため、" & vbCrLf & _
+                    sMsg = "他の端末で 『" & strExeID & "』 が起動されているため、" & vbCrLf & _
                                   "この端末で 『受注参照』 を起動することはできません。"
                 End If
                 Exit Try
