@@ -634,7 +634,7 @@ Partial Public Class FRM_FK03_HTU_MEI
             intRtn = FK01.FK01_FncEntry_PGID(C_HTUDSP_PGID, strGid, strMode, strErrMsg, False)
             If intRtn <> Com01Def.Com01Err.Ok Then
                 If intRtn > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" & strMode & _
+                    strErrMsg = "他の端末で 『" & strMode & _
                                 "』 が起動されているため、" & vbCrLf & _
                                 "この端末で 『" & "発注参照" & _
                                 "』 を起動することはできません。"
