@@ -973,7 +973,7 @@ Partial Public Class ProductionSearchForm
 
             If nRet <> 0 Then
                 If nRet > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" + strKidoPgNm + "』 が起動されているため、" + vbCrLf +
+                    strErrMsg = "他の端末で 『" + strKidoPgNm + "』 が起動されているため、" + vbCrLf +
                                   "この端末で 『生産参照』 を起動することはできません。"
                 End If
                 Exit Sub
