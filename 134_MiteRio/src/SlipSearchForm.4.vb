@@ -396,7 +396,7 @@ Partial Public Class SlipSearchForm
                 ' A positive return means the program ID is already registered by another
                 ' terminal.
                 If nRtn > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" + strPG_NM + "』 が起動されているため、" + vbCrLf + _
+                    strErrmsg = "他の端末で 『" + strPG_NM + "』 が起動されているため、" + vbCrLf + _
                              "この端末で 『入出庫参照』 を起動することはできません。"
                 End If
                 Exit Try
