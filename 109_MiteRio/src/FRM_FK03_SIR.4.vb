@@ -400,7 +400,7 @@ Partial Public Class FRM_FK03_SIR
             If nRet <> 0 Then
                 '-- 排他エラー処理
                 If nRet > 0 Then
-                    m_sBgErrMsg = "他の端末で 『" & oname & "』 が起動されているため、" & vbCrLf & _
+                    sErrMsg = "他の端末で 『" & oname & "』 が起動されているため、" & vbCrLf & _
                                   "この端末で 『仕入参照』 を起動することはできません。"
                 End If
                 'sErrMsgには関数の中でセット済み    
