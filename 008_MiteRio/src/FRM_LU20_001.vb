@@ -238,7 +238,7 @@ Public Class FRM_LU20_001
 
         ' Keys are left to the control while its list is open, so Enter picks an item instead of
         ' moving focus.
-        If GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Me.ActiveControl IsNot Nothing AndAlso GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             'プルダウン表示中、リターンした場合のみパス
         ElseIf Not Me.Enabled Then
             'プロシージャ内で無効にしている場合は何もしない
