@@ -89,7 +89,7 @@ Partial Public Class FiscalPeriodForm
     Private Sub FRM_LU61_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         ' While a dropdown is open, Enter is left to the dropdown instead of moving focus.
-        If GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If Me.ActiveControl Is Nothing OrElse GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode
