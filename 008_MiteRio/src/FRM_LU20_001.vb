@@ -150,7 +150,7 @@ Public Class FRM_LU20_001
             spdMain.Dock = System.Windows.Forms.DockStyle.Fill
 
             'スプレッドの列定義
-            If SetSpdDefine() <> 0 Then Exit Sub
+            If SetSpdDefine() <> 0 Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Exit Sub
 
             cboTyohyo.SelectedIndex = 0
 
