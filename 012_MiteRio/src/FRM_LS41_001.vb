@@ -212,7 +212,9 @@ Public Class FRM_LS41_001
 
             'スプレッドのフォーマット定義
             If SetSpdDefine() <> 0 Then
-                ' SetSpdDefine has already shown its own message on failure.
+                ' SetSpdDefine has already shown its own message on failure, so the form is only
+                ' marked Abort.
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
