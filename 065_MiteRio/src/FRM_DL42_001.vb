@@ -121,9 +121,10 @@ Public Class FRM_DL42_001
             spdBody.Visible = False
             spdBody.Dock = DockStyle.Fill
 
-            ' SetSpdDefine shows its own message. The rest of the setup, including the default
-            ' conditions and the branch combo, is skipped.
+            ' SetSpdDefine shows its own message, so the form is only marked Abort. The rest of the
+            ' setup, including the default conditions and the branch combo, is skipped.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
