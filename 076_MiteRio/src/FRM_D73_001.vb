@@ -155,9 +155,8 @@ Partial Public Class FRM_D73_001
 
             'スプレッドシート設定
             If SetSpdDefine() <> 0 Then
-                ' Leaving here skips creating the MDL_D73_001 lookup objects below, so they keep
-                ' whatever a previous form left or stay Nothing. The form is not aborted unless an
-                ' exception occurred.
+                ' SetSpdDefine has already shown its own message, so the form is only marked Abort.
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
