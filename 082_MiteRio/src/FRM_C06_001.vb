@@ -121,7 +121,7 @@ Public Class FRM_C06_001
             Me.spdMaster.Dock = DockStyle.Fill
 
             'スプレッドのデフォルトセル・カラム設定
-            If SetSpdDefine() <> 0 Then Exit Sub
+            If SetSpdDefine() <> 0 Then Me.DialogResult = DialogResult.Abort : Exit Sub
 
             Me.m_denkuList = New List(Of MDL_C06_001.typDenku)
             ' Clear and Add run on the form-level lists in place, so those lists must already
