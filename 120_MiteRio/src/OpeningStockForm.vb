@@ -91,8 +91,8 @@ Public Class OpeningStockForm
             pnlItiran.Dock = DockStyle.Fill
             spdMaster.Dock = DockStyle.Fill
 
-            ' SetSpdDefine shows its own message on failure, so errMsg stays empty here.
-            If SetSpdDefine() <> 0 Then Exit Sub
+            ' SetSpdDefine shows its own message on failure, so the form is only marked Abort.
+            If SetSpdDefine() <> 0 Then Me.DialogResult = DialogResult.Abort : Exit Sub
 
             '在庫開始日の表示
             lblZaikoKaisiYmd.Text = Com06.Com06_DayFmt(FK01.gunyZAIKO_KAISI_YMD)
