@@ -72,9 +72,9 @@ Partial Public Class FRM_LZ11_001
             spdMain.Visible = False
             spdMain.Dock = DockStyle.Fill
 
-            ' SetSpdDefine shows its own message, and sMsg here is still empty, so the Finally
-            ' shows nothing more and does not set Abort.
+            ' SetSpdDefine shows its own message, so the form is only marked Abort.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
