@@ -125,7 +125,8 @@ Public Class FRM_M56_001
             '■■■スプレッドの表示設定
             If SetSpdDefine() <> 0 Then
                 ' If the grid setup fails, the error has already been shown inside SetSpdDefine
-                ' and the data classes below are not created.
+                ' and the data classes below are not created, so the form is only marked Abort.
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
