@@ -233,6 +233,7 @@ Partial Module JournalExportModule
                     rwGrpKey.TORISK_CD = CStr(Drow("SIRSK_CD")).Trim
                     rwGrpKey.TORISK_YAYOI_HJO = CStr(Drow("M42_YAYOI_HJO")).Trim
                     rwGrpKey.BUKA_YAYOI_BMN = CStr(Drow("M28_YAYOI_BMN")).Trim
+                    KmkUserBMN = rwGrpKey.TORISK_YAYOI_HJO
                     nLCnt = 0
                     curMihaKin = 0
                 End If
@@ -274,9 +275,8 @@ Partial Module JournalExportModule
                                 .KARI_HJO = CStr(Drow("M24_YAYOI_HJO")).Trim
                             Case Else
                                 .KARI_HJO = Trim(rwGrpKey.TORISK_YAYOI_HJO)
-                                ' KmkUserBMN is not reset per group. The unpaid row uses the value
-                                ' from the last row that set it, which may belong to an earlier
-                                ' group when DENKU_CD 311 or 381 skipped the update.
+                                ' The unpaid row uses the value from the last row of its group that
+                                ' set it, or the group's supplier sub-account set at the group break.
                                 KmkUserBMN = .KARI_HJO
                         End Select
                     Else
