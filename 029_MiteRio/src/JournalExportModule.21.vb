@@ -211,6 +211,7 @@ Partial Module JournalExportModule
                     cGrpKey.TORISK_CD = CStr(drData.Item("SIRSK_CD")).Trim
                     cGrpKey.TORISK_YAYOI_HJO = CStr(drData.Item("M42_YAYOI_HJO")).Trim
                     cGrpKey.BUKA_YAYOI_BMN = CStr(drData.Item("M28_YAYOI_BMN")).Trim
+                    TokubetStr = cGrpKey.TORISK_YAYOI_HJO
                     SW_CNT_ForTorisk = 0
                     GroupMihaKin = 0
                 End If
@@ -247,9 +248,10 @@ Partial Module JournalExportModule
                                 ' instead of the supplier's sub-account.
                                 .KARI_HJO = CStr(drData.Item("M24_YAYOI_HJO")).Trim
                             Case Else
-                                ' TokubetStr keeps the debit sub-account of the latest non-return
-                                ' row. It becomes the sub-account on both sides of the transfer
-                                ' line.
+                                ' TokubetStr keeps the debit sub-account of the group's latest
+                                ' non-return row, or the group's supplier sub-account set at the
+                                ' key break. It becomes the sub-account on both sides of the
+                                ' transfer line.
                                 .KARI_HJO = Trim(cGrpKey.TORISK_YAYOI_HJO)
                                 '部課の場合は合算しない 2012/06/18
                                 TokubetStr = .KARI_HJO
