@@ -296,7 +296,7 @@ EndProc:
             PO_OneLine &= ",""1"""
             PO_OneLine &= ",""ふくろう販売"""
             PO_OneLine &= ",""1.01"""
-            PO_OneLine &= ",""" & FK01.gstrKaiMei & """"
+            PO_OneLine &= ",""" & Replace(FK01.gstrKaiMei, """", """""") & """"
             PO_OneLine &= ",""" & sComment & """"
             PO_OneLine &= ",""" & Com06.ToYMDFormat(VoucherDateFrom, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & """"
             PO_OneLine &= ",""" & Com06.ToYMDFormat(VoucherDateTo, Com06.FORMAT_DATE_TYPE.SLASH_YMD) & """"
@@ -304,7 +304,7 @@ EndProc:
             ' characters are replaced by its own separators.
             PO_OneLine &= ",""" & Com06.Com06_ToDate(PI_SyoriTime, Com06.DATESTR_TYPE.ALL).ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & """"
             PO_OneLine &= ",""" & Com06.Com06_ToDate(PI_SyoriTime, Com06.DATESTR_TYPE.ALL).ToString("HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo) & """"
-            PO_OneLine &= ",""" & MDL_Main.g_sComment & """"
+            PO_OneLine &= ",""" & Replace(MDL_Main.g_sComment, """", """""") & """"
 
 
             MakeHeaderString_For_SiwakeTxt = 0
@@ -346,12 +346,12 @@ EndProc:
                 PO_OneLine &= ",""" & .KASI_ZEIKBN & """"                       '貸方税区分
                 PO_OneLine &= ",""" & (.KASI_GAK) & """"                             '貸方金額
                 PO_OneLine &= ",""" & (.KASI_ZEI) & """"                             '貸方税額
-                PO_OneLine &= ",""" & .TEKIYOU & """"                         '摘要
-                PO_OneLine &= ",""" & .BANGOU & """"                          '番号
+                PO_OneLine &= ",""" & Replace(.TEKIYOU, """", """""") & """"                         '摘要
+                PO_OneLine &= ",""" & Replace(.BANGOU, """", """""") & """"                          '番号
                 PO_OneLine &= ",""" & .KIJITU & """"                          '期日
                 PO_OneLine &= ",""" & (.TORI_TYPE) & """"                           '取引区分
-                PO_OneLine &= ",""" & .SEISEIMOTO & """"                       '生成元
-                PO_OneLine &= ",""" & .MEMO & """"                       'メモ
+                PO_OneLine &= ",""" & Replace(.SEISEIMOTO, """", """""") & """"                       '生成元
+                PO_OneLine &= ",""" & Replace(.MEMO, """", """""") & """"                       'メモ
                 PO_OneLine &= ",""" & (.FUSEN1) & """"                              '付箋１
                 PO_OneLine &= ",""" & (.FUSEN2) & """"                              '付箋２
                 PO_OneLine &= ",""" & (.TYOUSEI) & """"                              '調整
