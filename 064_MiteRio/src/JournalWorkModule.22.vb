@@ -260,7 +260,7 @@ Partial Module JournalWorkModule
                         .KARI_HJO = CStr(row.Item("C84_KARI_HJO"))
 
                         'ミハライ補助科目に仮払、未払消費税合算、消費税返戻があったら切り替える
-                        If CStr(row.Item("DENKU_CD")).Trim <> "311" Then
+                        If CStr(row.Item("DENKU_CD")).Trim <> "311" AndAlso CStr(row.Item("DENKU_CD")).Trim <> "381" Then
                             sGrpMihaKariHjo = .KARI_HJO
                         End If
 
