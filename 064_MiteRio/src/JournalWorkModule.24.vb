@@ -500,6 +500,7 @@ Partial Module JournalWorkModule
                   If Com05_PathSeparate(g_sSiwakeTxt_FullPath, strPath, strFile) <> 0 Then
                      PO_ErrMsg = "フルパス文字列の分割に失敗しました。" & vbCrLf & _
                                  "（フルパス＝" & g_sSiwakeTxt_FullPath & "）"
+                     Exit Function
                   End If
 
                   ' InStrRev finds the last dot, so the suffix goes just before the final
