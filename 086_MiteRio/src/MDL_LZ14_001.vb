@@ -931,17 +931,17 @@ Module MDL_LZ14_001
 		L_sb.AppendLine(" HNB1.HIN_BNR_CD = HN.HIN_BNR_CD1 AND")
 		L_sb.AppendLine(" HNB1.KAISYA_CD = '" & gstrKaiCd & "' ")
 
-		' SO_SYU and SO_NYU are inner joins here, so a line whose source or destination warehouse
-		' is missing from M50 is dropped. The matching issue branch uses left joins for them.
+		' Like the matching issue branch, SO_SYU and SO_NYU are left joins, so a line whose source
+		' or destination warehouse is missing from M50 is kept.
 		L_sb.AppendLine(" INNER JOIN M50_SOUKO AS SO ON " & _
 						" SO.SOUKO_CD = H.IDOSOUKO_CD AND" & _
 						" SO.KAISYA_CD = '" & gstrKaiCd & "' ")
 
-		L_sb.AppendLine(" INNER JOIN M50_SOUKO AS SO_SYU ON " & _
+		L_sb.AppendLine(" LEFT JOIN M50_SOUKO AS SO_SYU ON " & _
 						" SO_SYU.SOUKO_CD = H.SYUSOUKO_CD AND" & _
 						" SO_SYU.KAISYA_CD = '" & gstrKaiCd & "' ")
 
-		L_sb.AppendLine(" INNER JOIN M50_SOUKO AS SO_NYU ON " & _
+		L_sb.AppendLine(" LEFT JOIN M50_SOUKO AS SO_NYU ON " & _
 						" SO_NYU.SOUKO_CD = H.NYUSOUKO_CD AND" & _
 						" SO_NYU.KAISYA_CD = '" & gstrKaiCd & "' ")
 
@@ -960,9 +960,9 @@ Module MDL_LZ14_001
 
 		'-------倉庫
 		If m_Joken.SoukoCd <> "" Then
-			' The warehouse filter tests SYUSOUKO_CD, while the row's SOUKO_CD is IDOSOUKO_CD. The
-			' office filter goes through IDOSOUKO_CD via SO.
-			L_sb.AppendLine(" H.SYUSOUKO_CD = '" & Replace(m_Joken.SoukoCd, "'", "''") & "' AND")
+			' The warehouse filter tests IDOSOUKO_CD, the row's SOUKO_CD. The office filter goes
+			' through IDOSOUKO_CD via SO.
+			L_sb.AppendLine(" H.IDOSOUKO_CD = '" & Replace(m_Joken.SoukoCd, "'", "''") & "' AND")
 		End If
 
 		'-------作業実行事業所
@@ -1087,12 +1087,12 @@ Module MDL_LZ14_001
 		L_sb.AppendLine(" B.DENKU_CD= '710' AND ")
 		L_sb.AppendLine(" H.IN_YMD <> H.OUT_YMD AND ")
 		' As on the receipt side, the period is matched on DEN_YMD and the warehouse filter on
-		' SYUSOUKO_CD.
+		' IDOSOUKO_CD.
 		L_sb.AppendLine(" (H.DEN_YMD BETWEEN '" & Replace(m_Joken.KikanFr, "'", "''") & "' AND '" & Replace(m_Joken.KikanTo, "'", "''") & "') AND")
 
 		'-------倉庫
 		If m_Joken.SoukoCd <> "" Then
-			L_sb.AppendLine(" H.SYUSOUKO_CD = '" & Replace(m_Joken.SoukoCd, "'", "''") & "' AND")
+			L_sb.AppendLine(" H.IDOSOUKO_CD = '" & Replace(m_Joken.SoukoCd, "'", "''") & "' AND")
 		End If
 
 		'-------作業実行事業所
