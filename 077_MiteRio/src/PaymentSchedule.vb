@@ -130,7 +130,7 @@ Module PaymentSchedule
                         'グループキー
                         strDtKey = .Tables(0).Rows(i)("GRP_CD")
                         'グループパス名称
-                        strDtName = .Tables(0).Rows(i)("GRP_RM")
+                        strDtName = .Tables(0).Rows(i)("GRP_RM").ToString
 
                         While strDtKey = CStr(.Tables(0).Rows(i)("GRP_CD"))   'キーが等しい間はコピー
                             table2.ImportRow(.Tables(0).Rows(i))
@@ -139,6 +139,9 @@ Module PaymentSchedule
                                 Exit While
                             End If
                         End While
+                        If strDtName <> "" AndAlso .Tables.Contains(strDtName) Then
+                            strDtName = strDtName & "(" & strDtKey & ")"
+                        End If
                         table2.TableName = strDtName    'グループ名称をテーブル名に設定
                         .Tables.Add(table2)
                         i = i - 1
@@ -178,7 +181,7 @@ Module PaymentSchedule
 
                         If .Rows.Count <> 0 Then
 
-                            .Rows.Add(CStr(.Rows(0)("GRP_CD")), CStr(.Rows(0)("GRP_RM")), "", "＊" & .TableName & "計＊", "", "",
+                            .Rows.Add(CStr(.Rows(0)("GRP_CD")), .Rows(0)("GRP_RM").ToString, "", "＊" & .TableName & "計＊", "", "",
                                                  decGoukei(genmKinCol.All), decGoukei(genmKinCol.Furikomi), decGoukei(genmKinCol.Genkin),
                                                  decGoukei(genmKinCol.Tegata), decGoukei(genmKinCol.Kogitte),
                                                  decGoukei(genmKinCol.Koufuri), decGoukei(genmKinCol.Sonota), "")   'ADD 2020/01/15
@@ -232,7 +235,7 @@ Module PaymentSchedule
                     End If
 
                     If k = PO_ds.Tables.Count - 1 Then
-                        tableG.Rows.Add(CStr(tableG.Rows(0)("GRP_CD")), CStr(tableG.Rows(0)("GRP_RM")), "", "＊" & gstrKaiRyk & "計＊", "", "",
+                        tableG.Rows.Add(CStr(tableG.Rows(0)("GRP_CD")), tableG.Rows(0)("GRP_RM").ToString, "", "＊" & gstrKaiRyk & "計＊", "", "",
                                              decGoukei(genmKinCol.All), decGoukei(genmKinCol.Furikomi), decGoukei(genmKinCol.Genkin),
                                              decGoukei(genmKinCol.Tegata), decGoukei(genmKinCol.Kogitte),
                                              decGoukei(genmKinCol.Koufuri), decGoukei(genmKinCol.Sonota), "")   'ADD 2020/01/15
