@@ -126,6 +126,7 @@ Module RankingDataLoader
                 PO_dt.Rows(ii).Item("JUNI") = ii + 1
 
                 If TotalTo = 0 Then
+                    Rate = 0
                     PO_dt.Rows(ii).Item("KOUSEIHI") = ""
                 Else
                     ' This is the share of the pre-trim total, rounded to one decimal. For
