@@ -66,8 +66,8 @@ Partial Public Class FRM_LS31_001
                     ' MaeFuriShaKin, which feeds both balances.
                     m_denKei.KaiShaKin -= CDec(PI_Row("SHA_KIN"))
                 End If
-                '未消金額に消込消込済金額＋未消込金額を減算
-                m_denKei.MiKesiKin -= (CDec(PI_Row.Item("KESI_TAISYO")) + CDec(PI_Row.Item("KESI_KIN")))
+                '未消金額に消込対象金額ー消込金額を減算
+                m_denKei.MiKesiKin -= (CDec(PI_Row.Item("KESI_TAISYO")) - CDec(PI_Row.Item("KESI_KIN")))
             End If
 
             '前会計の場合(GENKAKE_FL=3)
