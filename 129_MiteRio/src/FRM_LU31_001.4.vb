@@ -327,7 +327,7 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
                         m_denKei.UriZeikomi = m_denKei.UriZeikomi - (CDec(PI_Row("URI_ZEIOFF")) + CDec(PI_Row("URI_ZEI")))
                     End If
                 End If
-                m_denKei.MiKesiKin = m_denKei.MiKesiKin - (CDec(PI_Row("KESI_TAISYO")) + CDec(PI_Row("KESI_KIN"))) 'UPD 2012/05/01
+                m_denKei.MiKesiKin = m_denKei.MiKesiKin - (CDec(PI_Row("KESI_TAISYO")) - CDec(PI_Row("KESI_KIN"))) 'UPD 2012/05/01
                 ' On minus rows of this type, the receipt goes to MaeFuriNykKin instead of
                 ' UriNykKin.
                 If CInt(PI_Row("NYUDEN_SYU_FL")) = FKDef.genmNyuShaDenSyuFl.MaeFuri Then
