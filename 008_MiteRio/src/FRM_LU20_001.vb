@@ -1132,7 +1132,7 @@ Public Class FRM_LU20_001
                         ' group code and name. PI_ForExcel decides whether the sheet-name cell is
                         ' also set. Row 0 supplies the header, so every table needs at least one
                         ' row.
-                        Call KaiPage(CStr(tblHdr.Rows(0)("GRP_CD")), CStr(tblHdr.Rows(0)("GRP_RM")), True, PI_ForExcel)
+                        Call KaiPage(CStr(tblHdr.Rows(0)("GRP_CD")), tblHdr.Rows(0)("GRP_RM").ToString, True, PI_ForExcel)
                     End If
 
                     .Cell("**会社コード").Value = gstrKaiCd
@@ -1169,7 +1169,7 @@ Public Class FRM_LU20_001
                             ' Only rows other than the first and last of a table are tested for
                             ' overflow. On a break both holders are reset, so the first line of
                             ' the new page repeats the customer code, name and date.
-                            If KaiPage(CStr(tblHdr.Rows(i)("GRP_CD")), CStr(tblHdr.Rows(i)("GRP_RM")), False, False) = True Then
+                            If KaiPage(CStr(tblHdr.Rows(i)("GRP_CD")), tblHdr.Rows(i)("GRP_RM").ToString, False, False) = True Then
                                 strGroupCd_Bef = "12345678901234567890"
                                 strGroupRm_Bef = "12345678901234567890"
                             End If
