@@ -1331,7 +1331,7 @@ PROC_EXIT:
                 If wJ <> 0 Then
                     ' Every table after the first starts on a forced new page headed by its own
                     ' group. The sheet-rename cell is filled only for Excel output.
-                    KaiPage(CStr(tbl.Rows(0)("GRP_CD")), CStr(tbl.Rows(0)("GRP_RM")), True, PI_ForExcel)
+                    KaiPage(CStr(tbl.Rows(0)("GRP_CD")), tbl.Rows(0)("GRP_RM").ToString, True, PI_ForExcel)
                 End If
 
                 ExcelOut.Cell("**会社コード").Value = FK01.gstrKaiCd
@@ -1370,7 +1370,7 @@ PROC_EXIT:
                     '初回・最終行以外で改ページした場合はキーをリセット
                     If dNowC <> 0 _
                        And dNowC <> tbl.Rows.Count - 1 _
-                       AndAlso KaiPage(CStr(tbl.Rows(dNowC)("GRP_CD")), CStr(tbl.Rows(dNowC)("GRP_RM")), False, False) Then
+                       AndAlso KaiPage(CStr(tbl.Rows(dNowC)("GRP_CD")), tbl.Rows(dNowC)("GRP_RM").ToString, False, False) Then
 
                         ' After an in-table page break both keys go back to the placeholder, so
                         ' the new page repeats the payee and date on its first row.
