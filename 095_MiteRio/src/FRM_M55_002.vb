@@ -443,10 +443,9 @@ Public Class FRM_M55_002
                 If PI_ColTitle = True Then
                     strWkList = ""
                     For iCol = 0 To PI_OutList.Count - 1
-                        ' The title row is always joined by a tab and never enclosed, whatever
-                        ' delimiter and enclosure were chosen for the data rows.
-                        If iCol <> 0 Then strWkList = strWkList & vbTab
-                        strWkList = strWkList & PI_OutList(iCol).JpnColNm
+                        ' The title row uses the same delimiter and enclosure as the data rows.
+                        If iCol <> 0 Then strWkList = strWkList & PI_Kugiri
+                        strWkList = strWkList & PI_Kakomi & PI_OutList(iCol).JpnColNm & PI_Kakomi
                     Next
 
                     'タイトルの設定
@@ -483,7 +482,7 @@ Public Class FRM_M55_002
                             If Not DT.Rows(iRow).IsNull(strField) Then
                                 ' Text values are trimmed and enclosed. Only a CR+LF pair becomes
                                 ' a space, so a lone CR or LF stays in the value.
-                                strWkList = strWkList & PI_Kakomi & Strings.Replace(Trim(DT.Rows(iRow).Item(strField)), vbNewLine, " ") & PI_Kakomi
+                                strWkList = strWkList & PI_Kakomi & Strings.Replace(Strings.Replace(Trim(DT.Rows(iRow).Item(strField)), vbNewLine, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                             Else
                                 strWkList = strWkList & PI_Kakomi & PI_Kakomi
                             End If
@@ -561,6 +560,7 @@ Public Class FRM_M55_002
 
         Dim iRow As Integer
         Dim xlIndex As Integer
+        Dim package As ExcelPackage = Nothing
 
         'リターン値の設定
         Dim rtn As Integer = -255
@@ -618,7 +618,7 @@ Public Class FRM_M55_002
 
             ' Nothing reaches disk until package.Save(). A cancel or exception before that leaves
             ' no file, since the caller deleted any earlier one.
-            Dim package As New ExcelPackage(myFile)
+            package = New ExcelPackage(myFile)
 
             'EPPlusによるデータ出力
 
@@ -707,6 +707,10 @@ Public Class FRM_M55_002
             PO_ErrMsg = ex.Message & vbNewLine & vbNewLine & s.GetMethod().ReflectedType.ToString & vbNewLine & s.GetMethod().Name
 
         Finally
+            If Not package Is Nothing Then
+                package.Dispose()
+                package = Nothing
+            End If
             If Not ds Is Nothing Then
                 ds.Dispose()
                 ds = Nothing
