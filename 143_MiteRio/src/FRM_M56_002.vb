@@ -469,13 +469,13 @@ Public Class FRM_M56_002
                 Dim strDataRow As String = ""
                 Dim ii As Integer
                 Dim intFld As Integer
-                ' The heading line is tab-separated whatever delimiter was chosen.
+                ' The heading line is separated by PI_Kugiri, the same as the data lines.
                 If PI_ColTitle Then
                     '見出し
                     strDataRow = ""
                     For intFld = 0 To PI_OutList.Count - 1
                         If intFld <> 0 Then
-                            strDataRow &= vbTab
+                            strDataRow &= PI_Kugiri
                         End If
                         strDataRow &= PI_OutList(intFld).JpnColNm
                     Next
@@ -506,7 +506,7 @@ Public Class FRM_M56_002
                                 End If
                             Else
                                 If Not .Rows(ii).IsNull(strColNm) Then
-                                    strDataRow &= PI_Kakomi & Replace(Trim(.Rows(ii).Item(strColNm)), vbCrLf, " ") & PI_Kakomi
+                                    strDataRow &= PI_Kakomi & Replace(Replace(Trim(.Rows(ii).Item(strColNm)), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                                 Else
                                     '各項目がNullの場合は囲み文字効果を狙ってNull文字を設定する
                                     strDataRow &= PI_Kakomi & PI_Kakomi
