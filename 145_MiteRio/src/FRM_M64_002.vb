@@ -378,7 +378,7 @@ Public Class FRM_M64_002
                 If PI_ColTitle = True Then
                     strData = ""
                     For j = 0 To PI_OutList.Count - 1
-                        If j <> 0 Then strData = strData & vbTab
+                        If j <> 0 Then strData = strData & PI_Kugiri
                         strData = strData & PI_OutList(j).JpnColNm
                     Next j
                     SW.WriteLine(strData)
@@ -418,7 +418,7 @@ Public Class FRM_M64_002
                                             ' Values are trimmed and CRLF pairs are replaced by a
                                             ' space so each record stays on one line; a lone LF is
                                             ' not replaced.
-                                            strData = strData & PI_Kakomi & Replace(Trim(.Rows(i).Item(strSqlColNm)), vbCrLf, " ") & PI_Kakomi
+                                            strData = strData & PI_Kakomi & Replace(Replace(Trim(.Rows(i).Item(strSqlColNm)), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                                         Else
                                             ' A null text value becomes an empty enclosed pair,
                                             ' e.g. "" when PI_Kakomi is a double quote.
@@ -492,6 +492,7 @@ Public Class FRM_M64_002
         Dim dsData As DataSet = Nothing
         Dim iRow As Integer
         Dim ret As Integer = -255
+        Dim expPk As OfficeOpenXml.ExcelPackage = Nothing
 
         Try
             PO_ErrMsg = ""
@@ -540,7 +541,7 @@ Public Class FRM_M64_002
                 fInfo = New System.IO.FileInfo(PI_FileNm)
             End If
 
-            Dim expPk As New OfficeOpenXml.ExcelPackage(fInfo)
+            expPk = New OfficeOpenXml.ExcelPackage(fInfo)
             Dim sheet1 As OfficeOpenXml.ExcelWorksheet = expPk.Workbook.Worksheets.Add("Sheet1")
             iRow = 1
 
@@ -639,6 +640,10 @@ Public Class FRM_M64_002
             If dsData IsNot Nothing Then
                 dsData.Dispose()
                 dsData = Nothing
+            End If
+            If expPk IsNot Nothing Then
+                expPk.Dispose()
+                expPk = Nothing
             End If
 
             Try
