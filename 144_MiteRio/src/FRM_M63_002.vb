@@ -283,7 +283,7 @@ Public Class FRM_M63_002
                     wOut = ""
                     For j As Integer = 0 To PI_OutList.Count - 1
                         If j <> 0 Then
-                            wOut = wOut & vbTab
+                            wOut = wOut & PI_Kugiri
                         End If
                         wOut = wOut & PI_OutList(j).JpnColNm
                     Next
@@ -322,7 +322,7 @@ Public Class FRM_M63_002
                                     ' Embedded CRLFs become spaces so one record never spans two
                                     ' lines in the file.
                                     wOut = wOut & PI_Kakomi &
-                                        Replace(Trim(tbl.Rows(i).Item(wkCol1)), vbNewLine, " ") & PI_Kakomi
+                                        Replace(Replace(Trim(tbl.Rows(i).Item(wkCol1)), vbNewLine, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                                 Else
                                     wOut = wOut & PI_Kakomi & PI_Kakomi
                                 End If
@@ -389,7 +389,7 @@ Public Class FRM_M63_002
         Dim wRow As Integer
         ' Starts as failure so any early exit, including cancel, is reported as an error.
         Dim wkResult As Integer = -255
-        Dim epExcel As OfficeOpenXml.ExcelPackage
+        Dim epExcel As OfficeOpenXml.ExcelPackage = Nothing
         Dim epWorkSheet As OfficeOpenXml.ExcelWorksheet
         Dim wkZandNum As Integer
         Try
@@ -524,6 +524,10 @@ Public Class FRM_M63_002
             If myDs IsNot Nothing Then
                 myDs.Dispose()              'Dataset削除
                 myDs = Nothing
+            End If
+            If epExcel IsNot Nothing Then
+                epExcel.Dispose()
+                epExcel = Nothing
             End If
             Try
                 If m_frmSyori IsNot Nothing Then
