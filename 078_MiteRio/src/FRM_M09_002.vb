@@ -300,11 +300,10 @@ Public Class FRM_M09_002
                     'タイトル行を出力
                     wkRec = ""
 
-                    ' The header is always joined with a tab and left unenclosed, whatever
-                    ' PI_Kugiri and PI_Kakomi hold.
+                    ' The header uses the same PI_Kugiri and PI_Kakomi as the data rows.
                     For I2 As Integer = 0 To PI_OutList.Count - 1
-                        If I2 <> 0 Then wkRec &= vbTab
-                        wkRec = wkRec & PI_OutList(I2).JpnColNm
+                        If I2 <> 0 Then wkRec &= PI_Kugiri
+                        wkRec = wkRec & PI_Kakomi & PI_OutList(I2).JpnColNm & PI_Kakomi
                     Next
                     sw.WriteLine(wkRec)
                 End If
@@ -329,7 +328,7 @@ Public Class FRM_M09_002
                             ' enclosed; e.g. " AB<CRLF>C " with a double-quote PI_Kakomi gives "AB
                             ' C", and Null gives two quotes.
                             If Not wkDt.Rows(I1).IsNull(wkColName) Then
-                                wkRec = wkRec & PI_Kakomi & Replace(Trim(wkDt.Rows(I1).Item(wkColName)), vbCrLf, " ") & PI_Kakomi
+                                wkRec = wkRec & PI_Kakomi & Replace(Replace(Trim(wkDt.Rows(I1).Item(wkColName)), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                             Else
                                 wkRec = wkRec & PI_Kakomi & PI_Kakomi
                             End If
@@ -387,7 +386,7 @@ Public Class FRM_M09_002
 
         Dim wkRet As Integer
         Dim exFile As IO.FileInfo
-        Dim exPackage As ExcelPackage
+        Dim exPackage As ExcelPackage = Nothing
         Dim exSheet As ExcelWorksheet
         Dim wkRow As Integer
         Dim wkColName As String
@@ -492,6 +491,10 @@ Public Class FRM_M09_002
             If wkDs IsNot Nothing Then
                 wkDs.Dispose()
                 wkDs = Nothing
+            End If
+            If exPackage IsNot Nothing Then
+                exPackage.Dispose()
+                exPackage = Nothing
             End If
 
             Try
