@@ -1218,13 +1218,12 @@ Public Class FRM_M42_002
             ' Using, which closes the writer and leaves the rows written so far in the file.
             Using sw As New System.IO.StreamWriter(PI_FileNm, False, encode)
 
-                ' The title line is always joined with tabs and never wrapped in PI_Kakomi,
-                ' whatever separator the dialog returned.
+                ' The title line uses the same separator and PI_Kakomi as the data lines.
                 If PI_ColTitle Then
                     strBuff = ""
                     For i = 0 To PI_OutList.Count - 1
-                        If i <> 0 Then strBuff += vbTab
-                        strBuff += PI_OutList(i).JpnColNm
+                        If i <> 0 Then strBuff += PI_Kugiri
+                        strBuff += PI_Kakomi & PI_OutList(i).JpnColNm & PI_Kakomi
                     Next
                     sw.WriteLine(strBuff)
                 End If
@@ -1307,7 +1306,7 @@ Public Class FRM_M42_002
                                             ' space, so a record stays on one line. A null text
                                             ' value becomes an empty wrapped field, for example ""
                                             ' when PI_Kakomi is a double quote.
-                                            strBuff += PI_Kakomi & Replace(Trim(.Rows(i)(strColumn)), vbCrLf, " ") & PI_Kakomi
+                                            strBuff += PI_Kakomi & Replace(Replace(Trim(.Rows(i)(strColumn)), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                                         Else
                                             strBuff += PI_Kakomi & PI_Kakomi
                                         End If
@@ -1359,7 +1358,7 @@ Public Class FRM_M42_002
         Dim ds As DataSet = Nothing
         Dim sts As Integer
         Dim ExcelFileInfo As System.IO.FileInfo
-        Dim xlPackage As ExcelPackage
+        Dim xlPackage As ExcelPackage = Nothing
         Dim xlWorksheet As ExcelWorksheet
         Dim iX As Integer
         Dim strColumn As String
@@ -1545,6 +1544,10 @@ Public Class FRM_M42_002
             If Not ds Is Nothing Then
                 ds.Dispose()
                 ds = Nothing
+            End If
+            If Not xlPackage Is Nothing Then
+                xlPackage.Dispose()
+                xlPackage = Nothing
             End If
 
             Try
