@@ -1654,14 +1654,13 @@ Public Class FRM_M32_002
 
                 '出力列名
                 If PI_ColTitle Then
-                    ' The heading row is always tab-separated and unenclosed, whatever delimiter
-                    ' and enclosure were chosen for the data rows.
+                    ' The heading row uses the same delimiter and enclosure as the data rows.
                     stxt = ""
                     For j = 0 To PI_OutList.Count - 1
                         If j <> 0 Then
-                            stxt &= vbTab
+                            stxt &= PI_Kugiri
                         End If
-                        stxt &= PI_OutList(j).JpnColNm
+                        stxt &= PI_Kakomi & PI_OutList(j).JpnColNm & PI_Kakomi
                     Next
                     writer.WriteLine(stxt)
                 End If
@@ -1769,7 +1768,7 @@ Public Class FRM_M32_002
                                         ' Values are trimmed, and each CR+LF pair becomes a space
                                         ' so a record stays on one line. A lone CR or LF is left
                                         ' as it is.
-                                        stxt &= (PI_Kakomi & Replace(Trim(CStr(WkDataTbl.Rows.Item(i).Item(WkKey))), vbCrLf, " ") & PI_Kakomi)
+                                        stxt &= (PI_Kakomi & Replace(Replace(Trim(CStr(WkDataTbl.Rows.Item(i).Item(WkKey))), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi)
                                     Else
                                         ' A null text value becomes an empty enclosed field, for
                                         ' example two double quotes when the enclosure is a double
@@ -1829,6 +1828,7 @@ Public Class FRM_M32_002
         Dim sWork As String
         Dim iLineCnt As Integer
         Dim wkToknm As String
+        Dim objEP As ExcelPackage = Nothing
 
         ' As in MakeTxt, every early exit returns -255 and only a complete run returns 0.
         MakeExcel_Direct = -255
@@ -1874,7 +1874,7 @@ Public Class FRM_M32_002
             End If
 
             '新規ブックを定義する
-            Dim objEP As New ExcelPackage(objFInfo)
+            objEP = New ExcelPackage(objFInfo)
 
             'シートを定義する
             Dim objSheet As ExcelWorksheet
@@ -2032,6 +2032,10 @@ Public Class FRM_M32_002
             If Not oDtSet Is Nothing Then
                 oDtSet.Dispose()
                 oDtSet = Nothing
+            End If
+            If Not objEP Is Nothing Then
+                objEP.Dispose()
+                objEP = Nothing
             End If
             'データ取得、出力用のフォームを閉じる
             Try
