@@ -1373,10 +1373,9 @@ Public Class ProductPrintSettingsForm
                 If PI_ColTitle Then
                     txtLine = ""
                     For colNO = 0 To PI_OutList.Count - 1
-                        ' The title row always separates titles with a tab and never adds
-                        ' PI_Kakomi, whatever separator and enclosure the data rows use.
-                        If colNO <> 0 Then txtLine = txtLine & vbTab
-                        txtLine = txtLine & PI_OutList(colNO).JpnColNm
+                        ' The title row uses the same separator and enclosure as the data rows.
+                        If colNO <> 0 Then txtLine = txtLine & PI_Kugiri
+                        txtLine = txtLine & PI_Kakomi & PI_OutList(colNO).JpnColNm & PI_Kakomi
                     Next
                     writer.WriteLine(txtLine)
                 End If
@@ -1468,7 +1467,7 @@ Public Class ProductPrintSettingsForm
                                         ' is not replaced. A null text value writes only the two
                                         ' enclosure characters, so with a double quote as
                                         ' PI_Kakomi it appears as two quotes.
-                                        txtLine = txtLine & PI_Kakomi & Replace(Trim(CStr(tbl.Rows(rowNO)(wkStr))), vbCrLf, " ") & PI_Kakomi
+                                        txtLine = txtLine & PI_Kakomi & Replace(Replace(Trim(CStr(tbl.Rows(rowNO)(wkStr))), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                                     Else
                                         txtLine = txtLine & PI_Kakomi & PI_Kakomi
                                     End If
@@ -1529,7 +1528,7 @@ Public Class ProductPrintSettingsForm
         Dim recIdx As Integer
         Dim rowNO As Integer
         Dim FileInf As FileInfo
-        Dim excelPkg As ExcelPackage
+        Dim excelPkg As ExcelPackage = Nothing
         Dim ExcelApp As ExcelWorksheet
 
         MakeExcel_Direct = -255
@@ -1699,6 +1698,10 @@ Public Class ProductPrintSettingsForm
             If Not (dstList Is Nothing) Then
                 dstList.Dispose()
                 dstList = Nothing
+            End If
+            If Not (excelPkg Is Nothing) Then
+                excelPkg.Dispose()
+                excelPkg = Nothing
             End If
             Try
                 If Not (m_frmSyori Is Nothing) Then
