@@ -360,7 +360,7 @@ Public Class FRM_M67_002
                                     ' Text values are trimmed and each CR+LF pair becomes a space,
                                     ' so a record stays on one line. Null gives only the two
                                     ' enclosing marks.
-                                    wkLine = wkLine & PI_Kakomi & Replace(Trim(CStr(.Rows(i).Item(fldNm))), vbCrLf, " ") & PI_Kakomi
+                                    wkLine = wkLine & PI_Kakomi & Replace(Replace(Trim(CStr(.Rows(i).Item(fldNm))), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                                 Else
                                     wkLine = wkLine & PI_Kakomi & PI_Kakomi
                                 End If
