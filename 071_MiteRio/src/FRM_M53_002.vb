@@ -602,7 +602,7 @@ Public Class FRM_M53_002
                                 ' separator "," and enclosing character a double quote, " ABC " is
                                 ' written as "ABC". A null becomes two enclosing characters with
                                 ' nothing between them.
-                                strBuf = strBuf & PI_Kakomi & Replace(Trim(CStr(dtData.Rows(i)(strColName))), vbCrLf, " ") & PI_Kakomi
+                                strBuf = strBuf & PI_Kakomi & Replace(Replace(Trim(CStr(dtData.Rows(i)(strColName))), vbCrLf, " "), PI_Kakomi, PI_Kakomi & PI_Kakomi) & PI_Kakomi
                             Else
                                 strBuf = strBuf & PI_Kakomi & PI_Kakomi
                             End If
