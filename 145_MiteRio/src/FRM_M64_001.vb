@@ -346,7 +346,7 @@ Public Class FRM_M64_001
     ''' <param name="PO_ErrMsg">エラーメッセージ</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Private Function SetSpdCellLock(PI_FirstRow As Integer, PI_LastRow As Integer, PO_ErrMsg As String) As Integer
+    Private Function SetSpdCellLock(PI_FirstRow As Integer, PI_LastRow As Integer, ByRef PO_ErrMsg As String) As Integer
 
         Dim intRtn As Integer = -255
         Dim intTarRow, intTarCol As Integer
