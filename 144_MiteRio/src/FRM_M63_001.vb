@@ -310,7 +310,7 @@ Public Class FRM_M63_001
     '【引数】　IN PI_FirstRow ：開始行
     '　　　　　IN PI_LastRow  ：終了行
     '----------------------------------------------------------------------------------------------------------------------------
-    Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByVal PO_ErrMsg As String) As Integer
+    Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim intFromCol As Integer
         Dim intToCol As Integer
         Dim intRtn As Integer = -255
