@@ -285,7 +285,7 @@ Public Class FRM_M53_001
     ''' </summary>
     Private Function SetSpdCellLock(ByVal PI_FirstRow As Integer,
                                     ByVal PI_LastRow As Integer,
-                                    ByVal PO_ErrMsg As String) As Integer
+                                    ByRef PO_ErrMsg As String) As Integer
         SetSpdCellLock = -255
         Dim intCol As Integer
         Dim intToCol As Integer
