@@ -103,7 +103,7 @@ Partial Public Class StaffMasterForm
 
     End Sub
 
-    Private Function SetSpdCellLockTanto(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByVal PO_ErrMsg As String) As Integer
+    Private Function SetSpdCellLockTanto(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByRef PO_ErrMsg As String) As Integer
 
         ' Returns 0 on success and -255 on any failure.
         SetSpdCellLockTanto = -255
