@@ -442,7 +442,7 @@ Partial Public Class StaffMasterForm
     ''' <summary>
     ''' 入力対象をセット（部門）
     ''' </summary>
-    Private Function SetSpdCellLockBuka(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByVal PO_ErrMsg As String) As Integer
+    Private Function SetSpdCellLockBuka(ByVal PI_FirstRow As Integer, ByVal PI_LastRow As Integer, ByRef PO_ErrMsg As String) As Integer
         Dim WK_RTN As Integer = -255
         Dim trkcol As Integer, cnterCol As Integer
         Try
