@@ -1171,6 +1171,8 @@ Module MDL_LU21_001
                             PO_ErrMsg = "1次ワークの更新に失敗しました。(回収予定　前月以前)"
                         Case 1
                             PO_ErrMsg = "1次ワークの更新に失敗しました。(回収予定　当月予定)"
+                        Case 2
+                            PO_ErrMsg = "1次ワークの更新に失敗しました。(回収予定　翌月以降)"
                     End Select
 
                     Exit Try
