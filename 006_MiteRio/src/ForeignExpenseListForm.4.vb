@@ -68,6 +68,7 @@ Partial Public Class ForeignExpenseListForm
             ' Every error, including a missing program ID, is shown here before returning.
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
     End Function
