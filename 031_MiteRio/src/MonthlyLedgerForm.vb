@@ -1724,7 +1724,7 @@ CONTINUE_FOR:
                 Dim nLoopCount As Integer = 0
                 ' Polls every 100 ms until the launched program registers a window handle. After
                 ' 51 polls that find nothing, about five seconds, the wait ends without a message.
-                ' Any other result leaves with ReadPgHandle's message.
+                ' Any other result leaves after ReadPgHandle's own message box.
                 Do
                     Call System.Threading.Thread.Sleep(100)
                     nRtn = ReadPgHandle(C_URIDAI_PGID, ErrMsg)
@@ -1881,6 +1881,7 @@ CONTINUE_FOR:
         Finally
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
 
