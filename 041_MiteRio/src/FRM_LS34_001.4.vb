@@ -577,6 +577,7 @@ NextLoop:
         Finally
             If (PO_ErrMsg <> "") Then
                 MessageBox.Show(PO_ErrMsg, "未払金元帳", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
     End Function
