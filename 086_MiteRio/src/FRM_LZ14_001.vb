@@ -1052,6 +1052,7 @@ ExitPoint:
         Finally
             If PO_ErrMsg <> "" Then
                 MessageBox.Show(PO_ErrMsg, C_XLS_SHEET_NM, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
 ' GoTo from inside Try passes through Finally, so the message is shown before -255 is returned.
