@@ -628,6 +628,7 @@ Public Class BillingDetailForm
         Finally
             If PO_ErrMsg <> "" Then
                 System.Windows.Forms.MessageBox.Show(PO_ErrMsg, "請求一覧表", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
 
