@@ -80,7 +80,10 @@ Partial Public Class FRM_LS31_001
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & w_st.GetFrame(0).GetMethod.ReflectedType.ToString & vbCrLf & w_st.GetFrame(0).GetMethod.Name
 
         Finally
-            If PO_ErrMsg <> "" Then MessageBox.Show(PO_ErrMsg, "仕入先元帳", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            If PO_ErrMsg <> "" Then
+                MessageBox.Show(PO_ErrMsg, "仕入先元帳", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
+            End If
         End Try
 
 
