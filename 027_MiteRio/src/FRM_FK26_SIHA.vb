@@ -476,6 +476,7 @@ Public Class FRM_FK26_SIHA
 						Exit Do
 					End If
 				Else
+					strMsg = ""
 					Exit Sub
 				End If
 			Loop
