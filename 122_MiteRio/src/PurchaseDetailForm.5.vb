@@ -140,6 +140,7 @@ Partial Public Class PurchaseDetailForm
                     Case Else
                         ' Any other reply, including a failure, ends here; ReadPgHandle has
                         ' already shown its own message.
+                        strErrMsg = ""
                         Exit Sub
                 End Select
             Loop
