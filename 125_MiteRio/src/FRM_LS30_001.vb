@@ -1263,6 +1263,7 @@ Public Class FRM_LS30_001
                     End If
                 Else
                     'SQLエラー発生
+                    sErrMsg = ""
                     Exit Try
                 End If
             Loop
