@@ -128,6 +128,7 @@ Partial Public Class FRM_LZ11_001
                             Exit Do
                         End If
                     Case Else
+                        errMsg = ""
                         Exit Sub
                 End Select
 
