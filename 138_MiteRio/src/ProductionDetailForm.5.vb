@@ -111,6 +111,7 @@ Partial Public Class ProductionDetailForm
 
                     Case Else
                         'その他エラー
+                        ErrMsg = ""
                         Return
 
                 End Select
