@@ -101,7 +101,9 @@ Public Class FRM_LU11_002
             'データ保持
             If SetJoken(strMsg) < 0 Then Exit Sub
             'ini初期値設定
-            Call Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Call Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            End If
             ' DialogResult must be OK before Close, or the caller sees the dialog as cancelled. If
             ' SetJoken fails above, the dialog stays open and Finally shows its message.
             DialogResult = Windows.Forms.DialogResult.OK
