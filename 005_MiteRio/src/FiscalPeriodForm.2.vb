@@ -78,7 +78,9 @@ Partial Public Class FiscalPeriodForm
         End If
 
         'プリンタ
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+        If cboPrinter.SelectedItem IsNot Nothing Then
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+        End If
 
         Call WriteIni()
 
@@ -405,7 +407,7 @@ Partial Public Class FiscalPeriodForm
             'プレビュー時であってもプリンター指定される場合がある
             Dim blnRtn As Boolean = False
             Dim strWanPrint As String = ""
-            Dim strSelPrinter As String = cboPrinter.SelectedItem.Text
+            Dim strSelPrinter As String = If(cboPrinter.SelectedItem Is Nothing, "", cboPrinter.SelectedItem.Text)
             Dim strPrinterNm As String = ""
             ' An empty result means the chosen printer is unusable, so the fallback printer
             ' returned in strWanPrint is tried next.
