@@ -543,7 +543,9 @@ Public Class BalanceConfirmForm
 
 
             '→プリンタの印刷前回実行データを保存 start
-            Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Call Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+            End If
             '←プリンタの印刷前回実行データを保存 end
 
 
@@ -555,7 +557,7 @@ Public Class BalanceConfirmForm
             strBiko = ""
 
             '→プリンタプルダウン依存 start
-            WstrPrinterNM = cboPrinter.SelectedItem.Text
+            WstrPrinterNM = If(cboPrinter.SelectedItem Is Nothing, "", cboPrinter.SelectedItem.Text)
             strPrinter = Com02_CheckWanPrinter(WstrPrinterNM, strBiko, bolPreview)
             '←プリンタプルダウン依存 end
 
