@@ -247,7 +247,7 @@ Public Class FRM_LU20_001
             ' stops F1 from starting a second search.
             Select Case e.KeyCode
                 Case Keys.Enter
-                    Select Case Me.ActiveControl.Name
+                    Select Case If(Me.ActiveControl Is Nothing, "", Me.ActiveControl.Name)
                         Case "chkPreview"
                             e.Handled = True
                             ' Enter on the preview box moves focus forward, wrapping after the
