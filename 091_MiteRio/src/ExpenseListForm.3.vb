@@ -644,7 +644,7 @@ Partial Public Class ExpenseListForm
             End If
             ' Polls every 100 ms while ReadPgHandle reports MainForm and gives up after the 51st
             ' such result, about 5.1 seconds. NotOpen ends the wait at once, and any other status
-            ' leaves silently unless msg1 was set. The form stays disabled until Finally.
+            ' leaves after ReadPgHandle's own message box. The form stays disabled until Finally.
             Dim cnt As Integer = 0
             Do While (True)
                 Threading.Thread.Sleep(100)
