@@ -397,7 +397,7 @@ Public Class FRM_DL02_001
             'スプレッド初期化
             Me.spdBody.Visible = False
 
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
