@@ -158,7 +158,7 @@ Partial Public Class FRM_DL18_001
 
             spdBody.Visible = False
 
-            If m_frmSyori IsNot Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
