@@ -405,7 +405,7 @@ Public Class FRM_DL41_002
 
         Dim dirNm As String = txtOutDir.Text
 
-        Dim fileDialog As FolderBrowserDialog = New FolderBrowserDialog()
+        Using fileDialog As FolderBrowserDialog = New FolderBrowserDialog()
 
         ' An empty folder box starts the browser at gstrMyTmpDirNm.
         If dirNm = "" Then
@@ -421,6 +421,7 @@ Public Class FRM_DL41_002
             dirNm = fileDialog.SelectedPath.Trim
             txtOutDir.Text = dirNm
         End If
+        End Using
 
     End Sub
 
