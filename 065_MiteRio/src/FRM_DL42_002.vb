@@ -383,7 +383,7 @@ Public Class FRM_DL42_002
         Dim strDefPath As String = Me.txtOutDir.Text
 
         '参照ダイアログの起動
-        Dim cdlg As New System.Windows.Forms.FolderBrowserDialog()
+        Using cdlg As New System.Windows.Forms.FolderBrowserDialog()
 
         ' An empty folder box starts the dialog in the program's temp folder.
         If strDefPath = "" Then
@@ -400,6 +400,7 @@ Public Class FRM_DL42_002
             strDefPath = cdlg.SelectedPath.Trim
             Me.txtOutDir.Text = strDefPath
         End If
+        End Using
 
     End Sub
 End Class
