@@ -326,7 +326,7 @@ Partial Module QuotationQueries
             strSQL.AppendLine(" IsNull(TN.GAZO_FILE_NM, '') AS GAZO_FILE_NM, ") ' 見積担当者の画像ファイル名
             strSQL.AppendLine(" IsNull(TU.TANKA_KETA, 0) AS TANKA_KETA, ") ' 単価小数点桁数
             strSQL.AppendLine(" IsNull(TU.KIN_KETA, 0) AS KIN_KETA, ") ' 金額小数点桁数
-            strSQL.AppendLine(" IsNull(TU.KIN_KETA, 0) AS TUKA_KIGO ") ' 通貨記号
+            strSQL.AppendLine(" IsNull(TU.TUKA_KIGO, '') AS TUKA_KIGO ") ' 通貨記号
 
 
             strSQL.AppendLine("FROM ")
