@@ -144,7 +144,7 @@ Partial Public Class PurchaseHistoryForm
 
             'Formload処理へ
             m_fntBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Or Drawing.FontStyle.Bold)
-            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style Xor Drawing.FontStyle.Bold)
+            m_fntUnBold = New Font(btnMoveFirst.Font, btnMoveFirst.Font.Style And Not Drawing.FontStyle.Bold)
 
             ' Assigning Nothing to an Integer stores 0.
             m_nDataNo = Nothing
