@@ -626,9 +626,10 @@ MakeBdList_Exit:
         ' Runs on a worker thread. WaitForExit blocks only this thread, until the launched program
         ' ends.
         Dim strErrMsg As String = ""
+        Dim prc As Process = Nothing
         Try
             Dim strCmdLine As String = m_BgKick.ExeCmdLine
-            Dim prc As Process = Process.Start(m_BgKick.ExeFullPath, strCmdLine)
+            prc = Process.Start(m_BgKick.ExeFullPath, strCmdLine)
             ' IsKickOk is true only while the program is running. Both flags are cleared after a
             ' normal exit.
             m_BgKick.IsKickOk = True
@@ -640,6 +641,7 @@ MakeBdList_Exit:
             Dim st As StackFrame = New StackTrace().GetFrame(0)
             strErrMsg = ex.Message & vbNewLine & vbNewLine & st.GetMethod.ReflectedType.ToString & vbNewLine & st.GetMethod.Name
         Finally
+            If prc IsNot Nothing Then prc.Dispose()
             If strErrMsg <> "" Then
                 If m_BgKick.ErrMsg <> "" Then m_BgKick.ErrMsg += vbNewLine & vbNewLine
                 m_BgKick.ErrMsg += strErrMsg
