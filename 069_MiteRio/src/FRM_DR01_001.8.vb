@@ -24,6 +24,7 @@ Partial Public Class FRM_DR01_001
             If PI_OneHd1.DEN_YMD <> PI_OneHd2.DEN_YMD Then GoTo JUMP_EXIT
             If PI_OneHd1.TIKU_CD <> PI_OneHd2.TIKU_CD Then GoTo JUMP_EXIT
             If PI_OneHd1.TIKU_NM <> PI_OneHd2.TIKU_NM Then GoTo JUMP_EXIT
+            If PI_OneHd1.TOKSK_CD <> PI_OneHd2.TOKSK_CD Then GoTo JUMP_EXIT
             If PI_OneHd1.TOKSK_NM1 <> PI_OneHd2.TOKSK_NM1 Then GoTo JUMP_EXIT
             If PI_OneHd1.TOKSK_NM2 <> PI_OneHd2.TOKSK_NM2 Then GoTo JUMP_EXIT
             If PI_OneHd1.GOTANTOU <> PI_OneHd2.GOTANTOU Then GoTo JUMP_EXIT
