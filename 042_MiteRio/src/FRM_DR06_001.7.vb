@@ -93,6 +93,7 @@ Partial Public Class FRM_DR06_001
             If PI_OneHd1.NOUKI_YMD <> PI_OneHd2.NOUKI_YMD Then Exit Try
             If PI_OneHd1.TIKU_CD <> PI_OneHd2.TIKU_CD Then Exit Try
             If PI_OneHd1.TOKSK_TNO <> PI_OneHd2.TOKSK_TNO Then Exit Try
+            If PI_OneHd1.TOKSK_CD <> PI_OneHd2.TOKSK_CD Then Exit Try
             If PI_OneHd1.TOKSK_NM1 <> PI_OneHd2.TOKSK_NM1 Then Exit Try
             If PI_OneHd1.TOKSK_NM2 <> PI_OneHd2.TOKSK_NM2 Then Exit Try
             If PI_OneHd1.GOTANTOU <> PI_OneHd2.GOTANTOU Then Exit Try
