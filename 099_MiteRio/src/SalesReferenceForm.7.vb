@@ -173,6 +173,7 @@ Partial Public Class SalesReferenceForm
             If PI_OneHd1.GENKAKE_FL <> PI_OneHd2.GENKAKE_FL Then Return 50
             If PI_OneHd1.TAX_PROC_FL <> PI_OneHd2.TAX_PROC_FL Then Return 50
             If PI_OneHd1.TOKSK_TNO <> PI_OneHd2.TOKSK_TNO Then Return 50
+            If PI_OneHd1.TOKSK_CD <> PI_OneHd2.TOKSK_CD Then Return 50
             If PI_OneHd1.TOKSK_NM1 <> PI_OneHd2.TOKSK_NM1 Then Return 50
             If PI_OneHd1.TOKSK_NM2 <> PI_OneHd2.TOKSK_NM2 Then Return 50
             If PI_OneHd1.TAN_CD <> PI_OneHd2.TAN_CD Then Return 50
