@@ -78,7 +78,9 @@ Partial Public Class FiscalPeriodForm
         End If
 
         'プリンタ
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+        If cboPrinter.SelectedItem IsNot Nothing Then
+            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", cboPrinter.SelectedItem.Text)
+        End If
 
         Call WriteIni()
 
@@ -89,7 +91,7 @@ Partial Public Class FiscalPeriodForm
     Private Sub FRM_LU61_001_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         ' While a dropdown is open, Enter is left to the dropdown instead of moving focus.
-        If GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
+        If Me.ActiveControl Is Nothing OrElse GetCustomControlIsDroppedDown(Me.ActiveControl) = True Then Exit Sub
         If Me.Enabled = False Then Exit Sub
 
         Select Case e.KeyCode
@@ -405,7 +407,7 @@ Partial Public Class FiscalPeriodForm
             'プレビュー時であってもプリンター指定される場合がある
             Dim blnRtn As Boolean = False
             Dim strWanPrint As String = ""
-            Dim strSelPrinter As String = cboPrinter.SelectedItem.Text
+            Dim strSelPrinter As String = If(cboPrinter.SelectedItem Is Nothing, "", cboPrinter.SelectedItem.Text)
             Dim strPrinterNm As String = ""
             ' An empty result means the chosen printer is unusable, so the fallback printer
             ' returned in strWanPrint is tried next.

@@ -150,7 +150,7 @@ Public Class FRM_LU20_001
             spdMain.Dock = System.Windows.Forms.DockStyle.Fill
 
             'スプレッドの列定義
-            If SetSpdDefine() <> 0 Then Exit Sub
+            If SetSpdDefine() <> 0 Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Exit Sub
 
             cboTyohyo.SelectedIndex = 0
 
@@ -238,7 +238,7 @@ Public Class FRM_LU20_001
 
         ' Keys are left to the control while its list is open, so Enter picks an item instead of
         ' moving focus.
-        If GetCustomControlIsDroppedDown(Me.ActiveControl) Then
+        If Me.ActiveControl IsNot Nothing AndAlso GetCustomControlIsDroppedDown(Me.ActiveControl) Then
             'プルダウン表示中、リターンした場合のみパス
         ElseIf Not Me.Enabled Then
             'プロシージャ内で無効にしている場合は何もしない
@@ -247,7 +247,7 @@ Public Class FRM_LU20_001
             ' stops F1 from starting a second search.
             Select Case e.KeyCode
                 Case Keys.Enter
-                    Select Case Me.ActiveControl.Name
+                    Select Case If(Me.ActiveControl Is Nothing, "", Me.ActiveControl.Name)
                         Case "chkPreview"
                             e.Handled = True
                             ' Enter on the preview box moves focus forward, wrapping after the
@@ -426,12 +426,13 @@ Public Class FRM_LU20_001
             '抽出データが無ければここで処理終了
             If m_ds.Tables.Count < 1 Then
                 ' With no tables at all the search ends here with the zero-result message, and
-                ' Hyoji is not entered.
+                ' the screen returns to Init, which disables print and Excel.
+                Call SubChangeMode(MyMode.Init)
                 strMSG = "集計結果は０件でした。"
                 Exit Try
             End If
-            ' Only table 0 is tested for rows. When it is empty the grid is not refilled, yet
-            ' Hyoji is still entered below, which shows spdMain and enables print and Excel.
+            ' Only table 0 is tested for rows. When it is empty the grid is not refilled; the
+            ' screen returns to Init, which disables print and Excel, and the zero-result message is shown.
             If m_ds.Tables(0).Rows.Count <> 0 Then
 
                 m_frmSyori.SetBarValue(1, 0, 0)
@@ -451,6 +452,10 @@ Public Class FRM_LU20_001
                 spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
                 spdMain.ActiveSheet.SetActiveCell(0, 0)                             'セルにフォーカス移動
                 spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Bottom, FarPoint.Win.Spread.HorizontalPosition.Right)
+            Else
+                Call SubChangeMode(MyMode.Init)
+                strMSG = "集計結果は０件でした。"
+                Exit Try
             End If
 
             '一覧表示画面を最前面に
@@ -871,18 +876,21 @@ Public Class FRM_LU20_001
 
             Dim frmPreview As FRM_COM01_Preview
             frmPreview = New FRM_COM01_Preview("回収予定表", FK01.gstrMyTmpDirNm & "\" & "回収予定表", strPrinterNm)
-            ' GetDocument finds the report by the title given to Report.Start in PrintData; keep
-            ' the two strings equal.
-            frmPreview.SetDocument(XlsxReport1.GetDocument("回収予定表"))
+            Try
+                ' GetDocument finds the report by the title given to Report.Start in PrintData; keep
+                ' the two strings equal.
+                frmPreview.SetDocument(XlsxReport1.GetDocument("回収予定表"))
 
-            'プレビュー画面表示（モードレスとモーダルの2種類有り）
-            If chkPreview.Checked = True Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-            frmPreview.Dispose()
-            frmPreview = Nothing
+                'プレビュー画面表示（モードレスとモーダルの2種類有り）
+                If chkPreview.Checked = True Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End Try
 
         Catch ex As Exception
             Dim objStackTrace As New System.Diagnostics.StackTrace()
@@ -1124,7 +1132,7 @@ Public Class FRM_LU20_001
                         ' group code and name. PI_ForExcel decides whether the sheet-name cell is
                         ' also set. Row 0 supplies the header, so every table needs at least one
                         ' row.
-                        Call KaiPage(CStr(tblHdr.Rows(0)("GRP_CD")), CStr(tblHdr.Rows(0)("GRP_RM")), True, PI_ForExcel)
+                        Call KaiPage(CStr(tblHdr.Rows(0)("GRP_CD")), tblHdr.Rows(0)("GRP_RM").ToString, True, PI_ForExcel)
                     End If
 
                     .Cell("**会社コード").Value = gstrKaiCd
@@ -1161,7 +1169,7 @@ Public Class FRM_LU20_001
                             ' Only rows other than the first and last of a table are tested for
                             ' overflow. On a break both holders are reset, so the first line of
                             ' the new page repeats the customer code, name and date.
-                            If KaiPage(CStr(tblHdr.Rows(i)("GRP_CD")), CStr(tblHdr.Rows(i)("GRP_RM")), False, False) = True Then
+                            If KaiPage(CStr(tblHdr.Rows(i)("GRP_CD")), tblHdr.Rows(i)("GRP_RM").ToString, False, False) = True Then
                                 strGroupCd_Bef = "12345678901234567890"
                                 strGroupRm_Bef = "12345678901234567890"
                             End If

@@ -117,10 +117,12 @@ Module MDL_LS41_003
 
                         End While
 
+                        ' Table names in a DataSet must be unique, so a BNR_NM already taken by
+                        ' another group gets its code appended.
+                        If PO_ds.Tables.Contains(strBnrNm) Then
+                            strBnrNm = strBnrNm & "(" & strBefBnrCd & ")"
+                        End If
                         tblTmp.TableName = strBnrNm
-                        ' Table names in a DataSet must be unique, so each group needs a distinct
-                        ' BNR_NM. A repeated name makes Add throw, and the Catch returns the
-                        ' error.
                         PO_ds.Tables.Add(tblTmp)
                         ' Steps back one row because Next i advances again. Without this, the
                         ' first row of the next group would be skipped. VB evaluates the For bound
@@ -132,7 +134,7 @@ Module MDL_LS41_003
                 Next i
 
                 '全社を削除
-                PO_ds.Tables.RemoveAt(0)
+                If PO_ds.Tables.Count > 1 Then PO_ds.Tables.RemoveAt(0)
 
             End If
 
@@ -530,7 +532,7 @@ Ext:
 
                 Case SuiiSortType.SirTan
                     bufSQL_Union.AppendLine(" M.EIG_TNT_CD AS BNR_CD, ")
-                    bufSQL_Union.AppendLine(" BNR.TAN_RM AS BNR_NM, ")
+                    bufSQL_Union.AppendLine(" IsNull(BNR.TAN_RM, '" & ChrW(&H3000) & "') AS BNR_NM, ")
 
                 Case Else
                     bufSQL_Union.AppendLine(" '' AS BNR_CD, ")

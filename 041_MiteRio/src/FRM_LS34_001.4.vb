@@ -202,9 +202,11 @@ NextLoop:
                 ' included.
                 spdMain.Sheets(SheetIdx).FrozenTrailingRowCount = 2
             Next
-            spdMain.Sheets(0).Visible = False
-            ' Sheet 0 is the template and is hidden. Index 1 is the first supplier sheet.
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.Sheets(0).Visible = False
+                ' Sheet 0 is the template and is hidden. Index 1 is the first supplier sheet.
+                spdMain.ActiveSheetIndex = 1
+            End If
             ShowData_S = 0
             Exit Function
         Catch ex As Exception
@@ -270,7 +272,7 @@ NextLoop:
             Else
                 m_denKei.KaiShaKin -= CDec(PI_Row("SHA_KIN"))
             End If
-            m_denKei.MiKesiKin -= CDec(PI_Row("KESI_TAISYO")) + CDec(PI_Row("KESI_KIN"))
+            m_denKei.MiKesiKin -= CDec(PI_Row("KESI_TAISYO")) - CDec(PI_Row("KESI_KIN"))
         End If
 
         '全ての消込み日付の中で一番遅いもの（＝同じ伝票内一番遅い消込み日付(20090209)）を求め、
@@ -575,6 +577,7 @@ NextLoop:
         Finally
             If (PO_ErrMsg <> "") Then
                 MessageBox.Show(PO_ErrMsg, "未払金元帳", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                PO_ErrMsg = ""
             End If
         End Try
     End Function

@@ -121,9 +121,10 @@ Public Class FRM_DL42_001
             spdBody.Visible = False
             spdBody.Dock = DockStyle.Fill
 
-            ' SetSpdDefine shows its own message. The rest of the setup, including the default
-            ' conditions and the branch combo, is skipped.
+            ' SetSpdDefine shows its own message, so the form is only marked Abort. The rest of the
+            ' setup, including the default conditions and the branch combo, is skipped.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
@@ -1001,9 +1002,9 @@ Public Class FRM_DL42_001
                     '２件目以降
                     If drIdx <> 0 Then
                         ' Each line moves the offset by prtHeadRow. With a step of 3 and 14 lines,
-                        ' a new page starts once the offset reaches 42, and the offset then resets
-                        ' to 0.
-                        If rowNo >= prtDetCount * prtHeadRow Then
+                        ' a new page starts once the next offset would reach 42, and the offset
+                        ' then resets to 0.
+                        If rowNo + prtHeadRow >= prtDetCount * prtHeadRow Then
                             Pageno = Pageno + 1
                             MakeNewPage(GaiJyuPrnFl, Pageno, dr)
                             rowNo = 0

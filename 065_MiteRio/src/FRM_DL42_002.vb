@@ -69,6 +69,7 @@ Public Class FRM_DL42_002
             FK01.FK01_WriteOpeLog("設定", "詳細設定の保存")
 
             'チェック処理
+            If Me.ErrCheck(strMsg) < 0 Then Exit Try
             If Me.SetJoken(strMsg) < 0 Then Exit Try
 
             ' Runs only after SetJoken has updated m_Joken and the output folder entry.
@@ -382,7 +383,7 @@ Public Class FRM_DL42_002
         Dim strDefPath As String = Me.txtOutDir.Text
 
         '参照ダイアログの起動
-        Dim cdlg As New System.Windows.Forms.FolderBrowserDialog()
+        Using cdlg As New System.Windows.Forms.FolderBrowserDialog()
 
         ' An empty folder box starts the dialog in the program's temp folder.
         If strDefPath = "" Then
@@ -399,6 +400,7 @@ Public Class FRM_DL42_002
             strDefPath = cdlg.SelectedPath.Trim
             Me.txtOutDir.Text = strDefPath
         End If
+        End Using
 
     End Sub
 End Class
