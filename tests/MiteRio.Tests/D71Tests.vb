@@ -133,12 +133,12 @@ Public Class D71Tests
             tan.Text = "9999"
             tan.Modified = True
             Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
-            '売上伝票指定：出た一覧の1行目をマウスで選んで OK
+            '売上伝票指定：検索が終わって（画面が使えるようになって）出た一覧の1行目をマウスで選んで OK
             Using t As New Timer With {.Interval = 200}
                 AddHandler t.Tick,
                     Sub()
                         Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is ReceiptSelectForm AndAlso x.Visible)
-                        If dlg Is Nothing Then Return
+                        If dlg Is Nothing OrElse Not dlg.Enabled Then Return
                         t.Stop()
                         Dim spd As FpSpread = Ctl(Of FpSpread)(dlg, "ResultSpread")
                         Dim rect As Drawing.Rectangle = spd.GetCellRectangle(0, 0, 0, 1)

@@ -50,7 +50,7 @@ Public Class DR31Tests
         Dim saved As String() = FK01.gstrAddParam
         Try
             FK01.gstrAddParam = New String() {"", "0", CStr(C_NO)}
-            Return WithMessages(Nothing, Sub()
+            Return WithMessages(f, Sub()
                                              f.Show()
                                              Application.DoEvents()
                                          End Sub, Sub(t)
