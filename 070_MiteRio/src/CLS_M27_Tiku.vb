@@ -692,6 +692,7 @@ Public Class CLS_M27_Tiku
                     'ロックできない（キーエラー，タイムアウト等）
                     PO_ErrMsg = "他の端末または他の処理で処理中のため更新できません。"
                     PO_ErrMsg = PO_ErrMsg & "(地区マスタ　地区コード[" & PI_Cd & "])"
+                    intRtn = -115
                     Exit Try
 
                 'その他のエラー
