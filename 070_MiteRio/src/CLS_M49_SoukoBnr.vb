@@ -749,9 +749,10 @@ Public Class CLS_M49_SoukoBnr
                 wErr = m_Com01.ExecuteAdapter(wSql, wRs, "")
 
                 ' Ok means a row still references the code, so the delete is refused and wReturn
-                ' stays -255. Inv means no row, and the next pass runs.
+                ' becomes 15. Inv means no row, and the next pass runs.
                 If wErr = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この倉庫分類は" & wTblPnm & "で使用されているため削除できません" & "(倉庫分類コード[" & PI_DelCd & "])"
+                    wReturn = 15
                     Exit Try
 
                 ElseIf wErr <> Com01Def.Com01Err.Inv Then
