@@ -127,6 +127,7 @@ EndSub:
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
                 ' The loop stops at RowCount - 2, so the sheet's last row is never read or saved.
                 ' The code is taken from fixed column 2, the name from column 3 and the counter
@@ -180,6 +181,7 @@ EndSub:
                 Next
 
             End With
+            End Sub))
 
             '更新対象があれば
             If MitTekiyoWriteList(lstData, strMsg) < C_NORMAL Then GoTo ErrorExit
@@ -199,8 +201,8 @@ ErrorExit:
                         sf.GetMethod().ReflectedType.ToString() & vbCrLf & _
                         sf.GetMethod().Name
         Finally
-            ' This also shows exceptions caught above. The message box and the grid reads run on
-            ' the BackgroundWorker thread, because bgWorkerKousin_DoWork calls this routine.
+            ' This also shows exceptions caught above. The message box runs on the
+            ' BackgroundWorker thread, because bgWorkerKousin_DoWork calls this routine.
             If strMsg <> "" Then      'エラーメッセージあり？
                 MessageBox.Show(strMsg, "補助分類登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
@@ -228,6 +230,7 @@ ErrorExit:
         MitTekiyoWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -255,19 +258,19 @@ ErrorExit:
                     Case MstDef.defKousin.Del
                         ' Logged before the call, so the entry remains even if the call fails and
                         ' is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsMiTeki.FncDelete(udtData.CD, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsMiTeki.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsMiTeki.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select
