@@ -429,7 +429,7 @@ Partial Public Class FRM_M21_001
         Dim dstDataSource As DataSet = Nothing
         Dim RowIdx As Integer
         Dim clsXls As System.IO.FileInfo        'エクセルファイル操作
-        Dim clsXlsPkg As OfficeOpenXml.ExcelPackage
+        Dim clsXlsPkg As OfficeOpenXml.ExcelPackage = Nothing
         Dim clsXlsSheet As OfficeOpenXml.ExcelWorksheet
         Dim strSqlColNm As String
         Dim strJpnColNm As String
@@ -625,6 +625,11 @@ Partial Public Class FRM_M21_001
             If Not dstDataSource Is Nothing Then
                 dstDataSource.Dispose()
                 dstDataSource = Nothing
+            End If
+
+            If Not clsXlsPkg Is Nothing Then
+                clsXlsPkg.Dispose()
+                clsXlsPkg = Nothing
             End If
         End Try
     End Function
