@@ -119,6 +119,7 @@ Partial Public Class FRM_M21_001
 
             'スプレッド初期設定
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
