@@ -117,7 +117,7 @@ Partial Class FRM_FK19
         'btnAllKaijo
         '
         Me.btnAllKaijo.BackColor = System.Drawing.Color.FromArgb(CType(CType(51, Byte), Integer), CType(CType(153, Byte), Integer), CType(CType(153, Byte), Integer))
-        Me.btnAllKaijo.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.btnAllKaijo.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnAllKaijo.ForeColor = System.Drawing.Color.White
         Me.btnAllKaijo.Location = New System.Drawing.Point(479, 94)
         Me.btnAllKaijo.Name = "btnAllKaijo"
