@@ -7,6 +7,9 @@ Imports MiteRio.CLS_M52_Hin
 ''' registers the checked ones in one pass.
 ''' </summary>
 Public Class FRM_FK19
+
+    '一覧を検索したときの倉庫コード
+    Private m_SearchedSoukoCd As String = ""
     Private m_clsHin As New CLS_M52_Hin(FK01.gcnnMain)  'M52_HIN(倉庫別商品)用CLS
 
     '*******************************************************************************
@@ -130,6 +133,7 @@ Public Class FRM_FK19
             Dim strHinRm As New List(Of String)          '商品名（正式名称）
             ' Codes and names come back as parallel lists, so the same index pairs a code with its
             ' name. A negative result is a failure whose text is in Msg for Finally to show.
+            m_SearchedSoukoCd = txtSoukoCd.Text
             ErrNo = m_clsHin.GetHin_NotSoukoRegist(txtSoukoCd.Text, txtHinCdFr.Text, txtHinCdTo.Text, strHinCd, strHinRm, Msg)
             If ErrNo < 0 Then
                 Exit Sub
@@ -228,7 +232,7 @@ Public Class FRM_FK19
                         ' One SoukoHin is reused for every checked row, so it is reset before each
                         ' product.
                         SoukoHin.Initialize()
-                        SoukoHin.SOUKO_CD = txtSoukoCd.Text
+                        SoukoHin.SOUKO_CD = m_SearchedSoukoCd
                         SoukoHin.HIN_CD = .Items(i).Name
                         Dim Wk_Check As Boolean = False
                         ' The first failure stops the loop. Later checked products are not tried,
