@@ -363,6 +363,7 @@ Public Class FRM_LU08_001
             m_frmSyori.SetBarValue(1, 0, 0)
 
             'ワークテーブルに抽出データを作成する
+            SubChangeMode(MyMode.Init)
             If GetUriNikkeiData() < 0 Then Exit Sub
             ' The last row of a table is treated as its total row. A first table with one row or
             ' fewer therefore counts as no result, and the grid stays hidden.
@@ -585,7 +586,7 @@ Public Class FRM_LU08_001
             ' from Excel output.
             If PrintCommon(False, msg) < 0 Then Exit Sub
 
-            Dim frmView As New FRM_COM01_Preview(C_GAMEN_NAME, gstrMyTmpDirNm & "\" & C_GAMEN_NAME, sPrinterNm)
+            Using frmView As New FRM_COM01_Preview(C_GAMEN_NAME, gstrMyTmpDirNm & "\" & C_GAMEN_NAME, sPrinterNm)
             ' The document is taken from the report after PrintCommon has ended it, under the same
             ' name the sheet was started with.
             frmView.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
@@ -596,8 +597,7 @@ Public Class FRM_LU08_001
                 '直接印刷する
                 frmView.PrintDirect()
             End If
-            frmView.Dispose()
-            frmView = Nothing
+            End Using
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
@@ -743,8 +743,12 @@ Public Class FRM_LU08_001
 
         Try
             With XlsxReport1
-                ' The progress bar range is set from the number of tables.
-                m_frmSyori.SetBarValue(m_ds.Tables.Count - 1, 0, 0)
+                ' The progress bar range is set from the total number of rows.
+                Dim maxRow As Integer = 0
+                For Each tbl As DataTable In m_ds.Tables
+                    maxRow += tbl.Rows.Count
+                Next
+                m_frmSyori.SetBarValue(maxRow, 0, 0)
                 .FileName = gstrXlsDirNm & "\" & m_ExcelTemplateNm
                 .Report.Start(AdvanceSoftware.VBReport.ReportMode.Normal, C_XLS_SHEET_NM)
                 .Report.File()         'Open
