@@ -200,12 +200,13 @@ Public Class FRM_LU08_002
 
         Dim ret As Integer = -255
         Try
-            ' Initialize runs first so any field not set below is reset rather than kept from the
-            ' previous run.
-            PO_Joken.Initialize()
             ' With no office item selected, SelectedItem is Nothing; the exception path then
             ' returns -255 and OK stops.
-            PO_Joken.JigyouCd = CStr(cboJigyou.SelectedItem.Tag)
+            Dim strJigyouCd As String = CStr(cboJigyou.SelectedItem.Tag)
+            ' Initialize runs before any field is set so any field not set below is reset rather
+            ' than kept from the previous run.
+            PO_Joken.Initialize()
+            PO_Joken.JigyouCd = strJigyouCd
             PO_Joken.BukaCd = txtDenBuka.Text
             PO_Joken.TanCd = txtDenTanto.Text
             PO_Joken.TikuCd = txtDenTiku.Text
@@ -272,7 +273,9 @@ Public Class FRM_LU08_002
             ' 前回値保持用設定ファイル書き込み
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             '//印刷
-            Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            If Me.cboPrinter.SelectedItem IsNot Nothing Then
+                Com05.Com05_IniSet(gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            End If
 
             If chkGroup.Checked = True Then
                 Com05.Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "chkGroup", "1")
