@@ -945,6 +945,8 @@ Module MDL_LU08_001
                     ' compared with it again.
                     If PO_dt.Rows(j).Item("YMD").ToString < m_AllYmd.Item(i) Then
                         Dim dtRow As DataRow = MakeNewRow(m_AllYmd.Item(i), "", PO_dt)
+                        dtRow.Item("KEY_CD") = w_KeyCd
+                        dtRow.Item("KEY_NM") = w_KeyNm
                         PO_dt.Rows.InsertAt(dtRow, j + 1)
                     Else
                         j = j - 1
