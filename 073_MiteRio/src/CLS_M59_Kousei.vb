@@ -82,12 +82,11 @@ Public Class CLS_M59_Kousei
                 If i = 0 Or sData.KANSEIHIN_CD <> CStr(ds.Tables(0).Rows(i)("KANSEIHIN_CD")) Then
                     SetToStruct(ds.Tables(0).Rows(i), sData)
                     SetToStructBd(ds.Tables(0).Rows(i), sData)
+                    PO_DataList.Add(sData)
                 Else
                     'ボディ部分の追加
                     SetToStructBd(ds.Tables(0).Rows(i), sData)
                 End If
-
-                PO_DataList.Add(sData)
             Next
 
             'メモリ解放
@@ -151,10 +150,11 @@ Public Class CLS_M59_Kousei
         With PI_DataRow
             bdStruct.KANSEIHIN_CD = .Item("KANSEIHIN_CD")
             bdStruct.KOUSEI_FL = .Item("KOUSEI_FL")
+            bdStruct.LINE_NO = .Item("LINE_NO")
             bdStruct.ItemCode = .Item("HIN_CD")
-            bdStruct.ItemName = .Item("HIN_NM")
-            bdStruct.ItemNameAlt = .Item("HIN_NM2")
-            bdStruct.G_TANKA_FL = .Item("G_TANKA_FL")
+            bdStruct.ItemName = If(.IsNull("HIN_NM"), "", .Item("HIN_NM"))
+            bdStruct.ItemNameAlt = If(.IsNull("HIN_NM2"), "", .Item("HIN_NM2"))
+            bdStruct.G_TANKA_FL = If(.IsNull("G_TANKA_FL"), "", .Item("G_TANKA_FL"))
             bdStruct.InputQuantity = .Item("IRI_SUR")
             bdStruct.CASE_SUR = .Item("CASE_SUR")
             bdStruct.Quantity = .Item("SUR")
