@@ -853,7 +853,7 @@ Public Class PartsCompositionForm
 
     Private Sub txtCd_Enter(sender As Object, e As EventArgs) Handles txtKanseiHinCd.Enter
         Select Case CType(sender, Control).Name
-            Case "txtKouseiHinCd"
+            Case "txtKanseiHinCd"
                 lblSetumei.Text = "【完成品】完成品を指定してください。必須入力です"
             Case "cboKouseiHinFl"
                 lblSetumei.Text = "【完成品】リストから選択してください"
@@ -1390,11 +1390,13 @@ KEY_HANDLED:
             msg = ex.Message & vbCrLf & vbCrLf & st.GetFrame(0).GetMethod().ReflectedType.ToString & _
                 "" & vbCrLf & st.GetFrame(0).GetMethod().Name
         Finally
-            ' The form is re-enabled and the progress display stopped here whether or not the
-            ' check passes.
-            Me.Enabled = True
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            ' The form is re-enabled and the progress display stopped here only when the
+            ' check fails.
+            If rtn <> C_OK Then
+                Me.Enabled = True
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
             If msg <> "" Then MessageBox.Show(msg, "構成品登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
 
@@ -1468,11 +1470,11 @@ KEY_HANDLED:
                             Exit Try
                         End If
 
-                        ' Compares against every earlier row, so the later occurrence of a code is
+                        ' Compares against every earlier row not marked for deletion, so the later occurrence of a code is
                         ' the one reported. With codes A, B, A in rows 0 to 2, row 2 gets the
                         ' focus.
                         For j As Integer = 0 To i - 1
-                            If .Cells(j, enmCol.HinCd).Text = .Cells(i, enmCol.HinCd).Text Then
+                            If Not .Cells(j, enmCol.DelBtn).Value AndAlso .Cells(j, enmCol.HinCd).Text = .Cells(i, enmCol.HinCd).Text Then
                                 msg = "構成商品が重複しています"
                                 errRow = i
                                 errCol = enmCol.HinCd
