@@ -348,9 +348,12 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                 Exit Do
             Loop
 
-            ' The result of Commit is not checked here, but an exception from it still reaches
-            ' Catch and the rollback.
-            gcnnMain.Commit()
+            ' A failed Commit result or an exception from it both lead to the rollback.
+            ret = gcnnMain.Commit
+            If ret <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                GoTo Exit_Function
+            End If
             blnTrnsStart = False
 
             '処理成功...
@@ -470,7 +473,11 @@ Exit_Function:        '＜＜＜処理終了＞＞＞
                 Exit Do
             Loop
 
-            gcnnMain.Commit()
+            ret = gcnnMain.Commit
+            If ret <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                GoTo Exit_Function
+            End If
             blnTrnsStart = False
 
             '処理成功...
@@ -671,7 +678,12 @@ Bye_Bye:
             End If
 
             '削除動作の確定処理
-            gcnnMain.Commit()
+            ret = gcnnMain.Commit
+            If ret <> Com01Def.Com01Err.Ok Then
+                PO_ErrMsg = "トランザクションの確定に失敗しました。"
+                lngResult = -255
+                GoTo Exit_Function
+            End If
             blnTrnsStart = False
 
             If (lngResult = -255) Then
