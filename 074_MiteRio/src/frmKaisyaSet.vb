@@ -134,6 +134,10 @@ Public Class frmKaisyaSet
             'ログインする担当者の端末内容をC01_TANMATUに登録する
             If m_noLicenceLogin = False Then
                 If FncUpdate_C01_TANMATU(gstrTanmatu, Strings.Left(cboKaisya.Text, 4), txtTanCd.Text, w_ErrMsg) <> 0 Then
+                    'エラーメッセージは呼出先で表示済み
+                    w_ErrMsg = ""
+                    Me.Enabled = True
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
             End If
@@ -222,13 +226,11 @@ Public Class frmKaisyaSet
             '-------------------------------------------------------------------------------
             'パスワードチェック
             '-------------------------------------------------------------------------------
-            '担当者コード"9999"と保守用パスワードの組み合わせは売上請求書作成日対応中用、会社コード問わず。
-            If Trim(txtTanCd.Text) <> "9999" OrElse txtPassword.Text.Trim <> "YOUR_MAINTENANCE_PASSWORD" Then
-                If txtPassword.Text <> gusrFK02_Tanto.PASS Then
-                    MessageBox.Show("パスワードが不正です。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    txtPassword.Focus()
-                    Exit Function
-                End If
+            '担当者マスタのパスワードと照合する。
+            If txtPassword.Text <> gusrFK02_Tanto.PASS Then
+                MessageBox.Show("パスワードが不正です。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                txtPassword.Focus()
+                Exit Function
             End If
 
             FncErrCheck = 0
