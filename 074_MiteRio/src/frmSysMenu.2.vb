@@ -189,13 +189,17 @@ Partial Public Class frmSysMenu
             For intLOOP As Integer = 0 To tabMenu.TabPages.Count - 1
                 objTabPage = CType(tabMenu.TabPages(intLOOP), TabPage)
 
-                SetSyoriBtn_Saiki(objTabPage, PO_ErrMsg)
+                If SetSyoriBtn_Saiki(objTabPage, PO_ErrMsg) < 0 Then
+                    Exit Function
+                End If
             Next
 
             For intLOOP As Integer = 0 To TabTyouhyou.TabPages.Count - 1
                 objTabPage = CType(TabTyouhyou.TabPages(intLOOP), TabPage)
 
-                SetSyoriBtn_Saiki(objTabPage, PO_ErrMsg)
+                If SetSyoriBtn_Saiki(objTabPage, PO_ErrMsg) < 0 Then
+                    Exit Function
+                End If
             Next
 
             For intLOOP As Integer = 0 To 帳票ToolStripMenuItem.DropDownItems.Count - 1
@@ -218,7 +222,9 @@ Partial Public Class frmSysMenu
                     objcon.Text = objDropDown.DropDownItems(intLOOP2).Text
                     objPanel.Controls.Add(objcon)
 
-                    SetSyoriBtn_Saiki(objPanel, PO_ErrMsg)
+                    If SetSyoriBtn_Saiki(objPanel, PO_ErrMsg) < 0 Then
+                        Exit Function
+                    End If
 
                     objDropDown.DropDownItems(intLOOP2).Tag = objcon.Tag
                     objDropDown.DropDownItems(intLOOP2).Visible = objcon.Visible
@@ -266,7 +272,9 @@ Partial Public Class frmSysMenu
                 If TypeOf PI_conteiner.Controls(intLOOP) Is Panel OrElse
                    TypeOf PI_conteiner.Controls(intLOOP) Is GroupBox Then
 
-                    SetSyoriBtn_Saiki(PI_conteiner.Controls(intLOOP), PO_ErrMsg)
+                    If SetSyoriBtn_Saiki(PI_conteiner.Controls(intLOOP), PO_ErrMsg) < 0 Then
+                        Exit Function
+                    End If
                 Else
                     objBtn = PI_conteiner.Controls(intLOOP)
 
@@ -645,6 +653,7 @@ Partial Public Class frmSysMenu
 
             If intRET < 0 Then
                 MessageBox.Show(strErrMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                strErrMsg = ""
             End If
 
             If intRET = 15 Then
@@ -652,6 +661,9 @@ Partial Public Class frmSysMenu
                                 "メインメニュー終了の前に終了してください。", C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                 If FK01_FncToTopGamen(aP, strErrMsg) < 0 Then
+                    Me.Enabled = True
+                    Me.Cursor = Cursors.Default
+                    e.Cancel = True
                     Exit Sub
                 End If
                 ' 7 serves as the cancel signal for the check below.
@@ -818,7 +830,7 @@ Partial Public Class frmSysMenu
                     End If
 
                     ''ラベルサイズの設定
-                    Dim JKakusizetmp As Integer = (Math.Ceiling(SearchByte(tmpstr(4)) / m_nHani) + 2) * 12
+                    Dim JKakusizetmp As Integer = TextRenderer.MeasureText(InfoLinkLabel.Text, pnlInfoMain.Font, New Size(StrDesdatete, Integer.MaxValue), TextFormatFlags.WordBreak).Height
                     InfoLinkLabel.Size = New Size(StrDesdatete, JKakusizetmp)
 
                     ''ラベルに設定する場所(前回確定した次段の表示開始座標)
