@@ -58,7 +58,7 @@ Partial Public Class frmSysMenu
                 ' The report tab stops at the first page whose tag matches the button's tag. If
                 ' nothing matches, it falls back to the last report page, so with at least one
                 ' page the index never stays -1.
-                If CType(btn.Tag, String) = CType(tabMenu.TabPages(i).Tag, String) Then
+                If CType(btn.Tag, String) = CType(TabTyouhyou.TabPages(i).Tag, String) Then
                     selectTabTyouhyouIndex = i
                     Exit For
                 Else
