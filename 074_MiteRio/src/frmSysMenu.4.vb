@@ -141,6 +141,7 @@ Partial Public Class frmSysMenu
                          strMsg
                 Exit Sub
             End If
+            objProcess.Dispose()
 
             '他プログラム起動中アニメーション表示用バックグランドワーカー
             bgWorker.RunWorkerAsync()
@@ -184,6 +185,7 @@ Partial Public Class frmSysMenu
             ' message set before leaving is shown here.
             Me.Enabled = True
             Me.Cursor = Windows.Forms.Cursors.Default
+            Ani_ProgressRev1.EndDsp()
 
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, C_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
