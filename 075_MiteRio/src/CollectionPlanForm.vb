@@ -1165,7 +1165,7 @@ ErrExit:
             Next
             'some 帳票にめり込まないよう、処理を一番最後にって案がある・・
             spdMain.Sheets(0).Visible = False
-            spdMain.ActiveSheetIndex = 1
+            spdMain.ActiveSheetIndex = 2
 
             SubChangeMode(MyMode.Hyoji)
 
@@ -1609,6 +1609,8 @@ ErrExit:
                     ds = m_ds.Tables(i)
                     If i <> 0 Then
                         KaiPage(m_ds.Tables(i).Rows(0).Item("GRP_CD"), m_ds.Tables(i).Rows(0).Item("GRP_RM"), True, PI_ForExcel)
+                        wstrZenKubun = "12345678901234567890"
+                        wstrjuQBefore = "12345678901234567890"
                     End If
                     .Cell("**担当者コード・担当者名").Value = CStr(m_ds.Tables(i).Rows(0).Item("GRP_CD")) & "   " & CStr(m_ds.Tables(i).Rows(0).Item("GRP_RM"))
                     '出力時間
@@ -1839,6 +1841,8 @@ ErrExit:
 
                     If i <> 0 Then
                         KaiPage(m_ds.Tables(i).Rows(0).Item("GRP_CD"), m_ds.Tables(i).Rows(0).Item("GRP_RM"), True, PI_ForExcel)
+                        wstrZenKubun = "12345678901234567890"
+                        wstrjuQBefore = "12345678901234567890"
                     End If
 
                     .Cell("**担当者コード・担当者名").Value = CStr(m_ds.Tables(i).Rows(0).Item("GRP_CD")) & "   " & CStr(m_ds.Tables(i).Rows(0).Item("GRP_RM"))
