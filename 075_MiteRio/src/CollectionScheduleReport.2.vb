@@ -594,8 +594,8 @@ Partial Module CollectionScheduleReport
                 addKaisyuRow("SIME_YMD") = dtNYUSIME_YOTEITbl2.Rows(x).Item("SIME_YMD")
                 addKaisyuRow("SEIQ_ZAN") = dtNYUSIME_YOTEITbl2.Rows(x).Item("SEIQ_ZAN")
 
-                addKaisyuRow("SIME_YMD_ZEN") = dtNYUSIME_YOTEITbl2.Rows(x).Item("SIME_YMD")
-                addKaisyuRow("SEIQ_ZAN_ZEN") = dtNYUSIME_YOTEITbl2.Rows(x).Item("SEIQ_ZAN")
+                addKaisyuRow("SIME_YMD_ZEN") = dtNYUSIME_YOTEITbl2.Rows(x).Item("SIME_YMD_ZEN")
+                addKaisyuRow("SEIQ_ZAN_ZEN") = dtNYUSIME_YOTEITbl2.Rows(x).Item("SEIQ_ZAN_ZEN")
 
                 addKaisyuRow("KIN") = dtNYUSIME_YOTEITbl2.Rows(x).Item("KIN")
 
