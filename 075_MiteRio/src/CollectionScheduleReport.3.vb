@@ -231,7 +231,8 @@ Partial Module CollectionScheduleReport
         strSql.AppendLine(" LEFT JOIN (SELECT SEQSK_CD,SUM(KAISYU_KIN) AS KAISYU_KIN")
         strSql.AppendLine(" FROM R13_KAISYU_YOTEI")
         strSql.AppendLine(" WHERE KAISYU_YMD > '" & SqlText(m_Joken.ForecastYmd) & "99' AND ")
-        strSql.AppendLine(" SIME_YMD < '" & SqlText(m_Joken.ForecastYmd) & "01'  ")
+        strSql.AppendLine(" SIME_YMD < '" & SqlText(m_Joken.ForecastYmd) & "01' AND ")
+        strSql.AppendLine(" KAISYA_CD = '" & SqlText(gstrKaiCd) & "'")
         strSql.AppendLine(" GROUP BY SEQSK_CD) AS GAI ON GAI.SEQSK_CD = YOT.SEQSK_CD")
 
         strSql.AppendLine("WHERE ")
@@ -356,7 +357,7 @@ Partial Module CollectionScheduleReport
             End If
             '請求先コードTo
             If .SlipCodeTo <> "" Then
-                m_JokenSql.Append(" TK.SEQSK_CD <= '" & SqlText(.SlipCodeTo) & "' AND")
+                m_JokenSql.Append(" YOT.SEQSK_CD <= '" & SqlText(.SlipCodeTo) & "' AND")
             End If
 
         End With
