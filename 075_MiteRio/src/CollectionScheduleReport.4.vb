@@ -150,6 +150,7 @@ Partial Module CollectionScheduleReport
                                 "FROM  " & _
                                 "R13_KAISYU_YOTEI AS YOT " & _
                                 "WHERE SEQSK_CD='" & EscapeSqlText(CStr(ds_JI.Tables(0).Rows(sa).Item("SEQSK_CD")).Trim) & "'" & _
+                                " AND YOT.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' " & _
                                 " AND SIME_YMD <= '" & EscapeSqlText(m_Joken.ZenYoteiMatu) & "'  " & _
                                 "GROUP BY SEQSK_CD,SIME_YMD,SEIQ_ZAN " & _
                                 "ORDER BY SEQSK_CD,SIME_YMD DESC "                          '⑱
@@ -243,6 +244,7 @@ Partial Module CollectionScheduleReport
                                             " DISTINCT YOT.SIME_YMD,YOT.SEQSK_CD  " & _
                                             " FROM R13_KAISYU_YOTEI AS YOT " & _
                                             " WHERE YOT.SEQSK_CD='" & EscapeSqlText(CStr(dtTKTbl.Rows(sa).Item("SEQSK_CD")).Trim) & "'" & _
+                                            " AND YOT.KAISYA_CD = '" & EscapeSqlText(FK01.gstrKaiCd) & "' " & _
                                             " AND SIME_YMD <= '" & EscapeSqlText(m_Joken.ZenYoteiMatu) & "') AS SIME ON SIME.SEQSK_CD = D71_NYUKN_HD.SEQSK_CD " & _
                                             " WHERE  " & _
                                             " DEN_YMD<= '" & EscapeSqlText(m_Joken.ZenYoteiMatu) & "' " & _
