@@ -220,7 +220,8 @@ Partial Module CollectionScheduleReport
             .AppendLine(" LEFT JOIN (SELECT SEQSK_CD,SUM(KAISYU_KIN) AS KAISYU_KIN")
             .AppendLine(" FROM R13_KAISYU_YOTEI")
             .AppendLine(" WHERE KAISYU_YMD > '" & SqlText(m_Joken.ForecastMonth) & "99' AND ")
-            .AppendLine(" SIME_YMD < '" & SqlText(m_Joken.ForecastMonth) & "01'  ")
+            .AppendLine(" SIME_YMD < '" & SqlText(m_Joken.ForecastMonth) & "01' AND ")
+            .AppendLine(" KAISYA_CD = '" & SqlText(gstrKaiCd) & "'  ")
             .AppendLine(" GROUP BY SEQSK_CD) AS GAI ON GAI.SEQSK_CD = YOT.SEQSK_CD")
 
             .AppendLine("WHERE ")
@@ -260,7 +261,7 @@ Partial Module CollectionScheduleReport
         With m_Joken
 
             If Not .ForecastMonth = "" Then
-                WW_Str.AppendLine(" YOT.SIME_YMD <= '" & m_Joken.ZenYoteiMatu & "' AND")
+                m_JokenSqlJI.AppendLine(" YOT.SIME_YMD <= '" & m_Joken.ZenYoteiMatu & "' AND")
             End If
 
             '事業所CD
