@@ -20,7 +20,7 @@ Public Module Com09
 
         Try
             '座標指定ではないので配置画面をPrimaryScreenに限定する
-            Dim WK_screen As Screen() = Screen.AllScreens
+            Dim WK_screen As Screen() = {Screen.PrimaryScreen}
             ' Horizontal and vertical placement are set independently. Any value other than Left
             ' or Right, Center included, centres the form on that axis.
             Select Case PI_PosH
@@ -31,7 +31,7 @@ Public Module Com09
                     ' area gets a negative Left.
                     PI_Form.Left = WK_screen(0).WorkingArea.Width - PI_Form.Width
                 Case Else
-                    ' Positions use the working area of the first entry in Screen.AllScreens and
+                    ' Positions use the working area of the primary screen and
                     ' count from 0,0. Example: a width of 1920 and a form 801 wide give 960 -
                     ' 400.5 = 559.5, which CInt rounds to the even 560.
                     PI_Form.Left = CInt((WK_screen(0).WorkingArea.Width / 2) - (PI_Form.Width / 2))
@@ -85,14 +85,14 @@ Public Module Com09
             'Y座標が作業領域からはみ出している場合
             If ParentCenterX < displayRect.Left OrElse displayRect.Width < PI_Form.Width Then
                 ParentCenterX = displayRect.Left
-            ElseIf displayRect.Width < ParentCenterX + PI_Form.Width Then
+            ElseIf displayRect.Right < ParentCenterX + PI_Form.Width Then
                 ' The form's right edge is aligned with the working area's right edge. Example:
                 ' with Left 0 and Width 1920, a form 600 wide at X 1500 moves to 1320.
                 ParentCenterX = displayRect.Left + (displayRect.Width - PI_Form.Width)
             End If
             If ParentCenterY < displayRect.Top OrElse displayRect.Height < PI_Form.Height Then
                 ParentCenterY = displayRect.Top
-            ElseIf displayRect.Height < ParentCenterY + PI_Form.Height Then
+            ElseIf displayRect.Bottom < ParentCenterY + PI_Form.Height Then
                 ParentCenterY = displayRect.Top + (displayRect.Height - PI_Form.Height)
             End If
 
