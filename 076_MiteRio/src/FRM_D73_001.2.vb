@@ -367,7 +367,7 @@ Partial Public Class FRM_D73_001
 
                                 '要回収金額の取得
                                 If Read_YouKaisyuKin(Me.txtItiranCd.Text, strNyukinbiDt, decKaisyu_kin, strMsg) < 0 Then
-                                    Exit Sub
+                                    decKaisyu_kin = 0
                                 End If
 
                                 .Cells(m_curRow, 8).Value = decKaisyu_kin
