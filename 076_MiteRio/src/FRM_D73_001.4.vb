@@ -74,7 +74,7 @@ Partial Public Class FRM_D73_001
                     WW_allcnt = m_xlsOutRowCount
 
                     '改ページ処理 
-                    If i <> 0 And i <> WW_dt.Rows.Count - 1 AndAlso WW_allcnt >= m_Design_MeiCnt Then
+                    If i <> 0 AndAlso WW_allcnt >= m_Design_MeiCnt Then
                         '改ページ(１ペ－ジの明細数以上あった場合)
                         WW_PageNo = WW_PageNo + 1
                         MakeNewPage(WW_PageNo, WW_dt.Rows(i))
