@@ -531,7 +531,7 @@ Module PaymentSlipGenerator
             SmArgs.SIME_YMD(1) = PI_SihaInfo.sihaRec.SIME_YMD1.ToString.PadLeft(2, "0")   '仕入先マスタ．締め日１
             SmArgs.KAISYU_CD(1) = PI_SihaInfo.sihaRec.KAISYU_CD1.Trim '仕入先マスタ．回収サイト１
             SmArgs.SIME_YMD(2) = PI_SihaInfo.sihaRec.SIME_YMD2.ToString.PadLeft(2, "0")   '仕入先マスタ．締め日２
-            SmArgs.KAISYU_CD(2) = PI_SihaInfo.sihaRec.KAISYU_CD3.Trim '仕入先マスタ．回収サイト２
+            SmArgs.KAISYU_CD(2) = PI_SihaInfo.sihaRec.KAISYU_CD2.Trim '仕入先マスタ．回収サイト２
             SmArgs.SIME_YMD(3) = PI_SihaInfo.sihaRec.SIME_YMD3.ToString.PadLeft(2, "0")   '仕入先マスタ．締め日３
             SmArgs.KAISYU_CD(3) = PI_SihaInfo.sihaRec.KAISYU_CD3.Trim '仕入先マスタ．回収サイト３
 
