@@ -1245,7 +1245,7 @@ Public Class FRM_M09_001
                         e.Handled = True
                         HideEditor(True)
                         intRow = m_curRow
-                        intCol = spdMeisai.ActiveSheet.ColumnCount - 1
+                        intCol = CInt(enmCol.HinNm2)
                         ShowEditor(intRow, intCol)
                     End If
             End Select
@@ -2009,6 +2009,7 @@ Public Class FRM_M09_001
     Private Sub btnCopy_Click(sender As Object, e As EventArgs) Handles btnCopy.Click
         Dim frmEdit As New FRM_M09_003
         Call frmEdit.ShowDialog()
+        frmEdit.Dispose()
     End Sub
 
 #Region "各ボタンの説明"
