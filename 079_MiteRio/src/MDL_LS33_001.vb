@@ -897,6 +897,7 @@ Module MDL_LS33_001
             strSql.Length = 0
             strSql.AppendLine("DELETE FROM WLS33_MIHARAI_2 ")
             strSql.AppendLine("WHERE ")
+            strSql.AppendLine(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD ='" & gstrKaiCd & "' AND ")
             strSql.AppendLine(" SIRSK_CD IN ( ")
             strSql.AppendLine(" SELECT WK.SIRSK_CD FROM ")
             strSql.AppendLine(" WLS33_MIHARAI_2 AS WK ")
