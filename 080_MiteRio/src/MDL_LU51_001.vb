@@ -598,7 +598,7 @@ Module MDL_LU51_001
                     If m_Joken.SumiYmdFr <> "" Then
                         sbSql.AppendLine(" MAX_URI_YMD < '" & Com06_ForSql(m_Joken.SumiYmdFr, False) & "' AND ")
                     Else
-                        sbSql.AppendLine(" MAX_URI_YMD > '" & Com06_ForSql(m_Joken.SumiYmdTo, False) & "' AND ")
+                        sbSql.AppendLine(" (MAX_URI_YMD = '' OR MAX_URI_YMD > '" & Com06_ForSql(m_Joken.SumiYmdTo, False) & "') AND ")
                     End If
                 End If
                 sbSql.AppendLine(" TANID =  '" & gstrTanmatu & "' AND ")
