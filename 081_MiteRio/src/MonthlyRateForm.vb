@@ -39,6 +39,10 @@ Public Class MonthlyRateForm
     ''' </summary>
     Private m_curEditor As Control
     ''' <summary>
+    ''' True while the editor is hidden because scrolling took its cell out of view.
+    ''' </summary>
+    Private m_editorHiddenByScroll As Boolean = False
+    ''' <summary>
     ''' Set by a mouse press on the list, and cleared on Enter, EnterCell and LeaveCell.
     ''' </summary>
     Private m_SpdMouseDownFlg As Boolean = False
@@ -180,6 +184,7 @@ Public Class MonthlyRateForm
 
     Private Sub FRM_M66_001_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Closing is confirmed only when there are unsaved edits, and No is the default button.
+        HideEditor(True)
         If btnF5.Enabled AndAlso _
            MessageBox.Show("終了してよろしいですか？", "月別レート登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
             e.Cancel = True
@@ -306,7 +311,7 @@ Public Class MonthlyRateForm
             'ドラッグアンドドロップ禁止
             HistorySpread.SelectionBlockOptions = SelectionBlockOptions.None
             'アクティブ時のセル選択枠を全選択にする
-            ListSpread.ActiveSheet.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
+            HistorySpread.ActiveSheet.ReferenceStyle = FarPoint.Win.Spread.Model.ReferenceStyle.R1C1
 
             '選択範囲の指定方法の設定
             With HistorySpread.ActiveSheet.Models.Selection
@@ -530,7 +535,7 @@ Public Class MonthlyRateForm
     End Sub
 
     Private Sub spdMaster_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles ListSpread.LeftChange
-        If Not m_curEditor Is Nothing Then
+        If Not m_curEditor Is Nothing OrElse m_editorHiddenByScroll Then
             ' Frozen columns do not scroll sideways, so only an editor on a scrolling column needs
             ' to follow the scroll.
             If m_curCol >= ListSpread.ActiveSheet.FrozenColumnCount Then
@@ -544,7 +549,7 @@ Public Class MonthlyRateForm
     End Sub
 
     Private Sub spdMaster_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles ListSpread.TopChange
-        If Not m_curEditor Is Nothing Then
+        If Not m_curEditor Is Nothing OrElse m_editorHiddenByScroll Then
             ' Frozen rows do not scroll vertically, so only an editor below them needs to follow.
             If m_curRow >= ListSpread.ActiveSheet.FrozenRowCount Then
                 ResizeEditor()
@@ -586,6 +591,7 @@ Public Class MonthlyRateForm
 
             'エディタを持っているカ－ソルを移動する場合にエディタを消す
             m_curEditor = Nothing
+            m_editorHiddenByScroll = False
 
             'カレントセルをセット
             ListSpread.ActiveSheet.SetActiveCell(PI_Row, PI_Col)
@@ -651,6 +657,7 @@ Public Class MonthlyRateForm
         ' A cell rectangle at or past the top or left edge is taken as scrolled out of view.
         ' Hiding the editor here also commits its value to the cell.
         If rc.Left <= 0 Or rc.Top <= 0 Then
+            If Not m_curEditor Is Nothing Then m_editorHiddenByScroll = True
             HideEditor()
             Exit Sub
         End If
@@ -1149,6 +1156,7 @@ Public Class MonthlyRateForm
         Try
             ' Unsaved edits need confirmation first. On No, the editor returns to the active cell
             ' and nothing is reloaded.
+            HideEditor(True)
             If btnF5.Enabled AndAlso _
                MessageBox.Show("入力内容は登録されていません。破棄してもよろしいですか？", _
                                "月別レート登録", _
