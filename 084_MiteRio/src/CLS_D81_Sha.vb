@@ -735,6 +735,10 @@ Public Class CLS_D81_Sha
     Private Sub SetToStructBd(ByRef PI_dr As DataRow, _
                               ByRef PO_Struct As gtypShaHd)
 
+        '明細が存在しない行(結合結果がNULL)は追加しない
+        If PI_dr.IsNull("MEI_SEQ") Then
+            Exit Sub
+        End If
         Dim ds_Shas As New gtypShaBd
         ds_Shas.Initialize()
         ds_Shas.MEI_SEQ = CType(PI_dr.Item("MEI_SEQ"), Integer)
