@@ -355,10 +355,10 @@ Partial Public Class FRM_D36_001
                                 ' Running remainder; once it reaches 0 the outer loop stops, so
                                 ' later headers stay as the clear left them.
                                 m_Total.KonMikesiKin -= .KonKesiKin
-                                sum += .KesiKbn
                                 .SirKesi(.ShaHitIdx_in_SirKesi).KESI_KIN = .KonKesiKin
                                 .HenkoFlg = .SirKesi(.ShaHitIdx_in_SirKesi).KESI_KIN <> .SirKesi(.ShaHitIdx_in_SirKesi).KESI_KIN_Old
                             End If
+                            sum += .KesiKbn
                         End With
 
                         .KonKesiKin += .SirBd(iBd).KonKesiKin
