@@ -201,12 +201,13 @@ Public Class FRM_F03_001
             If FK01_GetSaiban_Oya(False, "7", SaibanList, Nothing, ErrMsg, Nothing, Nothing) = -255 Then
                 Exit Sub
             End If
-            ' This sets ErrMsg without leaving, so the form still enters FileNameInput and the
+            ' This sets ErrMsg and leaves, so the form enters InitErr and the
             ' message is shown from Finally.
             If SaibanList = genmSaibanHou.Nyuryoku Then
                 ErrMsg = "システムエラーです。" &
                             vbCrLf &
                             "（採番管理マスタで入庫伝票Noの採番方法が手入力に設定されています。）"
+                Exit Sub
             End If
 
             '-------------------------------
@@ -785,6 +786,7 @@ Public Class FRM_F03_001
         Dim strFullpath As String = ""
         Dim ErrMsg As String = ""
         Dim sfdFormat As System.Windows.Forms.SaveFileDialog = New SaveFileDialog
+        Dim package As ExcelPackage = Nothing
 
 
         Try
@@ -809,7 +811,7 @@ Public Class FRM_F03_001
                 fi = New System.IO.FileInfo(strFullpath)
             End If
             '開く
-            Dim package As New ExcelPackage(fi)
+            package = New ExcelPackage(fi)
 
             'ブック名の設定
             Dim worksheet As ExcelWorksheet = package.Workbook.Worksheets.Add("Sheet1")
@@ -915,6 +917,7 @@ Public Class FRM_F03_001
                     sf.GetMethod.ReflectedType.ToString & vbCrLf &
                     sf.GetMethod.Name
         Finally
+            If package IsNot Nothing Then package.Dispose()
             If ErrMsg <> "" Then
                 MessageBox.Show(ErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Me.DialogResult = DialogResult.Abort
