@@ -722,9 +722,9 @@ ExitFunction:
 
                 If (-99999999999D > ovfKIN) OrElse (ovfKIN > 99999999999D) Then
                     AddToImpErrLst(Row + 1, "金額計算の結果がオーバーフローしました")
-                    ' An overflow stops reading the whole file, not just this row. DataImport then
-                    ' takes the Case Else path, and the error list is not written to the log.
-                    GoTo ExitFunction
+                    ' An overflow skips only this row and reading continues. DataImport then
+                    ' writes the error list to the log.
+                    Continue For
                 End If
 
                 '---- リストに追加 ----
@@ -1142,6 +1142,7 @@ ExitFunction:
                     PO_HdStruct.JIGYOU_CD = m_TanLst(TanLstIdx).JIGYOU_CD
                 Case RTN_NG_SEARCH_M51
                     PO_ErrMsg = "システムエラーです。担当者コード＝'" & PO_HdStruct.TAN_CD & "'が担当者マスタに存在しません。"
+                    GoTo ExitFunction
                 Case Else
                     GoTo ExitFunction
             End Select
