@@ -353,6 +353,7 @@ Public Module Com08
         Dim StartTop As Integer = 0
         Dim ProgForm As FRM_COM09_001 = Nothing
         Dim CellValue As String = ""
+        Dim xlBig As OfficeOpenXml.ExcelPackage = Nothing
 
         '----------------------------------------------------------------------
         '   初期処理
@@ -424,7 +425,7 @@ Public Module Com08
 
             'エクセルに出力
             Call Com05_IniSet(FK01.gstrMyPgIniFullPath, PI_Foam.Name, "XlsPath", FilePath)
-            Dim xlBig As New OfficeOpenXml.ExcelPackage(fi1)
+            xlBig = New OfficeOpenXml.ExcelPackage(fi1)
             Dim ws As OfficeOpenXml.ExcelWorksheet
             For I = 0 To PI_Spd.Sheets.Count - 1
                 If PI_Spd.Sheets(I).Visible = True Then
@@ -664,6 +665,11 @@ Public Module Com08
             Catch ex As Exception
 
             End Try
+
+            If Not xlBig Is Nothing Then
+                xlBig.Dispose()
+                xlBig = Nothing
+            End If
 
         End Try
         Return Result
