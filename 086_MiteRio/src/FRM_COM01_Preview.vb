@@ -56,12 +56,15 @@ Public Class FRM_COM01_Preview
             ' fallback.
             Call Com05.Com05_IniGet(FK01.gstrMyIniFullPath, "Printer", "IniPrinter", WRK_DefaultPrinterNM)
 
-            ' SetDocument calls SetPrinter again whenever m_PrinterNm is non-blank, so the printer
-            ' chosen here lasts only until a document is set.
+            ' SetDocument calls SetPrinter again whenever m_PrinterNm is non-blank, so only the
+            ' IniPrinter value, kept in m_PrinterNm when no printer name was given, lasts after a document is set.
             If WRK_DefaultPrinterNM = "" Then
                 .SetPrinter(False, "Microsoft XPS Document Writer")
             Else
                 .SetPrinter(False, WRK_DefaultPrinterNM)
+                If PI_PrinterNm.Trim() = "" Then
+                    m_PrinterNm = WRK_DefaultPrinterNM
+                End If
             End If
 
         End With
