@@ -529,7 +529,7 @@ Public Class FRM_LZ14_001
 
                 '条件判定：期初=0,期中の動き全てなし、期末=0の場合は出力なし
                 If m_Joken.Jogai_All0 AndAlso
-                    (rowsT Is Nothing) AndAlso
+                    (rowsT Is Nothing OrElse rowsT.Length = 0) AndAlso
                     CDec(row("START_ZAN_SUR")) = 0 And
                     CDec(row("END_ZAN_SUR")) = 0 Then
                     '対象外(次のデータ)
@@ -620,7 +620,7 @@ MEISAI_SKIP:
             Next
 
             '最終商品計
-            If Not (spdMain.ActiveSheet Is Nothing) Then
+            If spdMain.ActiveSheetIndex > 0 Then
                 nRtn = AddRowHinKei(True, strErrMsg)
                 If nRtn < 0 Then
                     Exit Function
@@ -634,7 +634,7 @@ MEISAI_SKIP:
             Next
             ' The template is hidden and the first product sheet is made active.
             spdMain.Sheets(0).Visible = False
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then spdMain.ActiveSheetIndex = 1
 
             ShowData = 0
 
@@ -1722,7 +1722,7 @@ ExitPoint:
 
                     '条件判定：期初=0,期中の動き全てなし、期末=0の場合は出力なし
                     If m_Joken.Jogai_All0 AndAlso
-                        (rowsT Is Nothing) AndAlso
+                        (rowsT Is Nothing OrElse rowsT.Length = 0) AndAlso
                         CDec(row("START_ZAN_SUR")) = 0 And
                         CDec(row("END_ZAN_SUR")) = 0 Then
                         '対象外(次のデータ)
