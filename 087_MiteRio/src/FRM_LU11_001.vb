@@ -684,6 +684,16 @@ Public Class FRM_LU11_001
 
             Next
 
+            'テーブル名重複回避
+            If Me.ExistTableName(m_ds, dtData.TableName) = True Then
+                Dim j As Integer = 1
+                dtData.TableName = dtData.TableName + j.ToString("00")
+                While ExistTableName(m_ds, dtData.TableName)
+                    j += 1
+                    dtData.TableName = dtData.TableName + j.ToString("00")
+                End While
+            End If
+
             '最後を追加....
             m_ds.Tables.Add(dtData)
 
