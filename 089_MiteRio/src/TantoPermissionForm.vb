@@ -468,6 +468,7 @@ Public Class TantoPermissionForm
                 Case MyMode.Init    '初期表示時（検索条件は未表示）
                     '制御コントロール設定
                     Me.txtTanCd.ReadOnly = False
+                    Me.txtTanCd.TabStop = True
                     Me.pnlTanto.Visible = True
                     Me.pnlKengen.Visible = False
                     ' The next category click then does not write the list back into the lists of
