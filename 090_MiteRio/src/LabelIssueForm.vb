@@ -618,7 +618,9 @@ Public Class LabelIssueForm
         Try
             '該当データ検索処理
             If Not MDL_ML61_Main.MyDbManager.ExecuteAdapter(strSql, dsData, "").Equals(Com01Def.Com01Err.Ok) Then
-                ' A failed query returns Nothing without a message here.
+                ' A failed query shows an error message and returns Nothing.
+                MessageBox.Show("データの取得に失敗しました", ML61_Const.CSTR_MSGBOX_TITLE,
+                                 MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return Nothing
             End If
 
@@ -636,9 +638,10 @@ Public Class LabelIssueForm
         Catch ex As Exception
             '例外catch時処理
             Call MDL_ML61_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, New StackTrace().GetFrame(1))
+            Return Nothing
         End Try
 
-        ' After a caught exception, this returns the empty table created above, not Nothing.
+        ' A caught exception returns Nothing from the Catch above.
         Return dtData
 
     End Function
@@ -659,7 +662,6 @@ Public Class LabelIssueForm
                 MyDetailData = dtMeisaiData
                 MyDetailData.AcceptChanges()
             Else
-                Call MessageBox.Show(ML61_Const.CMSG_I_NO_DATA, ML61_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return False
             End If
         Catch ex As Exception
@@ -718,8 +720,6 @@ Public Class LabelIssueForm
                 MessageBox.Show(ML61_Const.CMSG_W_STOP_OUTPUT, ML61_Const.CSTR_MSGBOX_TITLE,
                                 MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-                XlsxReport1.Page.End()
-                XlsxReport1.Report.End()
                 Return False
             End If
 
@@ -1149,18 +1149,20 @@ Public Class LabelIssueForm
                                             FK01.gstrMyTmpDirNm & "\" & "ラベル",
                                             MyPrintInfo.Rows(intCnt)("PrintNm").ToString)
 
-                '★レポートデータを設定
-                frm.SetDocument(XlsxReport1.GetDocument("ラベル"))
+                Try
+                    '★レポートデータを設定
+                    frm.SetDocument(XlsxReport1.GetDocument("ラベル"))
 
-                If chkPrintPrev.Checked.Equals(True) Then
-                    ' ShowDialog blocks until the preview closes. PrintDirect sends the document
-                    ' to PrintNm without opening a window.
-                    frm.ShowDialog(Me)
-                Else
-                    frm.PrintDirect()
-                End If
-
-                frm.Dispose()
+                    If chkPrintPrev.Checked.Equals(True) Then
+                        ' ShowDialog blocks until the preview closes. PrintDirect sends the document
+                        ' to PrintNm without opening a window.
+                        frm.ShowDialog(Me)
+                    Else
+                        frm.PrintDirect()
+                    End If
+                Finally
+                    frm.Dispose()
+                End Try
                 frm = Nothing
                 Me.Refresh()
 
