@@ -175,7 +175,7 @@ Module MDL_ML61_Main
             End If
 
         Catch ex As Exception
-            Dim Sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(1)
+            Dim Sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
             '例外が発生した時の処理
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Sf)
         Finally
@@ -343,6 +343,7 @@ Module MDL_ML61_Main
             Dim Sf As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(1)
             '例外が発生した時の処理
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, Sf)
+            Return False
         End Try
 
         Return True
