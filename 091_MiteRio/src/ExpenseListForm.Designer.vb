@@ -1103,7 +1103,7 @@ Partial Class ExpenseListForm
         Me.spd1_Sheet3.ColumnHeader.Cells.Get(0, 13).Value = "税抜売価"
         Me.spd1_Sheet3.ColumnHeader.Cells.Get(0, 14).Value = "粗利額"
         Me.spd1_Sheet3.ColumnHeader.Cells.Get(0, 15).Value = "数量"
-        Me.spd1_Sheet3.ColumnHeader.Cells.Get(0, 16).Value = "数量"
+        Me.spd1_Sheet3.ColumnHeader.Cells.Get(0, 16).Value = "重量"
         Me.spd1_Sheet3.ColumnHeader.Cells.Get(0, 17).Value = "配賦後原単価"
         Me.spd1_Sheet3.ColumnHeader.Cells.Get(0, C_DSN_COLS).Value = "原"
         Me.spd1_Sheet3.ColumnHeader.Columns.Default.VisualStyles = CType(2, FarPoint.Win.VisualStyles)
@@ -1223,7 +1223,7 @@ Partial Class ExpenseListForm
         CurrencyCellType18.ShowSeparator = True
         Me.spd1_Sheet3.Columns.Get(16).CellType = CurrencyCellType18
         Me.spd1_Sheet3.Columns.Get(16).HorizontalAlignment = CType(3, FarPoint.Win.Spread.CellHorizontalAlignment)
-        Me.spd1_Sheet3.Columns.Get(16).Label = "数量"
+        Me.spd1_Sheet3.Columns.Get(16).Label = "重量"
         Me.spd1_Sheet3.Columns.Get(16).Locked = True
         Me.spd1_Sheet3.Columns.Get(16).VerticalAlignment = CType(2, FarPoint.Win.Spread.CellVerticalAlignment)
         Me.spd1_Sheet3.Columns.Get(16).Width = 71.0!
