@@ -180,6 +180,7 @@ LABEL_END:
             dsWork = Nothing
 
             '同時稼働禁止テーブルを削除
+            strSQL.Length = 0
             strSQL.Append("DELETE FROM C13_KINSI_PG ")
             strSQL.Append(" WHERE ")
             strSQL.Append(" PG_ID = '" & SqlEsc(PI_PgId) & "' AND ")
