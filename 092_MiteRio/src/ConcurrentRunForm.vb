@@ -87,7 +87,6 @@ Public Class ConcurrentRunForm
 
             'F10一覧出力は常に利用可能とする
             SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
-            Me.lblSentakuPG.Text = ""
 
         Catch ex As Exception
             Dim st As New StackTrace()
@@ -226,9 +225,9 @@ Public Class ConcurrentRunForm
 
             prgID = CStr(Me.lstKijunPg.SelectedItem)
 
-            ' This keeps the text after the first "(" and removes every ")". For "Daily
+            ' This keeps the text after the last "(" and removes every ")". For "Daily
             ' Report(P01)" it yields "P01".
-            prgID = prgID.Substring(prgID.IndexOf("(") + 1)
+            prgID = prgID.Substring(prgID.LastIndexOf("(") + 1)
             prgID = prgID.Replace(")", "")
 
             Dim KinsiPrgId() As String
@@ -350,7 +349,7 @@ Public Class ConcurrentRunForm
 
             strPgId = CStr(Me.lstKijunPg.SelectedItem)
 
-            strPgId = strPgId.Substring(strPgId.IndexOf("(") + 1)
+            strPgId = strPgId.Substring(strPgId.LastIndexOf("(") + 1)
             strPgId = strPgId.Replace(")", "")
 
             DsData = New DataSet
