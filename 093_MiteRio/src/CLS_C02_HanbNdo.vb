@@ -538,13 +538,6 @@ Public Class CLS_C02_HanbNdo
                 strKaisyaCd = FK01.gstrKaiCd
             End If
 
-            'まずロックする
-            Dim iLockRet As Integer = FncLockMyRec(strKaisyaCd, PI_UpdStruct.SETL_YMD, PO_ErrMsg, PI_UpdStruct.CNTER)
-            If iLockRet <> 0 Then
-                rtnCode = iLockRet
-                Exit Try
-            End If
-
             'SQL文字列の編集
             strSql = ""
             strSql = "UPDATE C02_HANB_NDO SET "
@@ -590,6 +583,13 @@ Public Class CLS_C02_HanbNdo
                 End If
                 tu = True
 
+            End If
+
+            'まずロックする
+            Dim iLockRet As Integer = FncLockMyRec(strKaisyaCd, PI_UpdStruct.SETL_YMD, PO_ErrMsg, PI_UpdStruct.CNTER)
+            If iLockRet <> 0 Then
+                rtnCode = iLockRet
+                Exit Try
             End If
             iCan = Database.RunSql(strSql, iRowSize)
 
