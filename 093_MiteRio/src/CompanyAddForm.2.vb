@@ -264,6 +264,8 @@ Partial Public Class CompanyAddForm
             Select Case True
 
                 Case Else
+                    '表示中のパネルステップを保持
+                    Dim wkPrevPnel As PnlStep = m_MngPnel
                     'パネルステップを進める
                     m_MngPnel = CType(m_MngPnel + 1, PnlStep)
                     ' When the button reads 作成開始, the step is forced to 4 whatever panel is
@@ -366,6 +368,10 @@ Partial Public Class CompanyAddForm
                                     ' Runs only after a successful creation.
                                     SubF12Syori()
                                 End If
+                            End If
+                            '作成しなかった時は表示中のパネルステップに戻す
+                            If m_MngPnel = CType(4, PnlStep) Then
+                                m_MngPnel = wkPrevPnel
                             End If
 
                     End Select
