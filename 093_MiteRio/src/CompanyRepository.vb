@@ -420,6 +420,17 @@ Public Class CompanyRepository
 
         Try
             PO_ErrMsg = ""
+
+            If PI_CanCommit = True Then
+                '単独更新時
+                iRtn = Database.BeginTrans()
+                If iRtn <> 0 Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Function
+                End If
+                bBegin = True
+            End If
+
             ' A structure fresh from Initialize has CNTER -1, which switches the counter
             ' comparison off. Only a record obtained by a read is checked for changes made on
             ' other terminals.
@@ -456,16 +467,6 @@ Public Class CompanyRepository
             strSql &= "WHERE "
             ' The code is used only as the key and is never changed by an update.
             strSql &= " KAISYA_CD = '" & Replace(PI_UpdStruct.Code, "'", "''") & "' "
-
-            If PI_CanCommit = True Then
-                '単独更新時
-                iRtn = Database.BeginTrans()
-                If iRtn <> 0 Then
-                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                    Exit Function
-                End If
-                bBegin = True
-            End If
 
             iRtn = Database.RunSql(strSql, iKensu)
 
