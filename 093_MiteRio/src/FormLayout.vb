@@ -171,7 +171,7 @@ Module FormLayout
             ' is treated as an ordinary control.
             Select Case TypeName(PI_Ctl)
                 Case "RadioButton", "Ctl_ColorRadio"
-                    ' Members sharing the source radio button's parent are skipped, so the move
+                    ' Radio buttons sharing the source radio button's parent are skipped, so the move
                     ' leaves the group.
                     W_RadioGroup = PI_Ctl.Parent
             End Select
@@ -199,7 +199,9 @@ Module FormLayout
                         Dim W_FlgMoveOK As Boolean = True
                         If W_RadioGroup IsNot Nothing AndAlso
                             W_FocusTargetCtl.Parent IsNot Nothing AndAlso
-                            W_FocusTargetCtl.Parent.Equals(W_RadioGroup) = True Then
+                            W_FocusTargetCtl.Parent.Equals(W_RadioGroup) = True AndAlso
+                            (TypeName(W_FocusTargetCtl) = "RadioButton" OrElse
+                             TypeName(W_FocusTargetCtl) = "Ctl_ColorRadio") Then
                             W_FlgMoveOK = False
                         End If
 
