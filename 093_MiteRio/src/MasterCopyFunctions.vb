@@ -1035,29 +1035,29 @@ NextStep:
                     End If
                     sSql = PI_ColNm
 
-                Case "TOKSK_BNR_CD3"
+                Case "SIRSK_BNR_CD3"
 
                     ListTemp = PI_ListCopyMst.Where(Function(copyMst) copyMst.sTableNm = "M41_SIRSK_BNR").Select(Function(copyMst) copyMst).ToList
                     If ListTemp.Count = 0 Then
-                        sSql = "'' AS TOKSK_BNR_CD3 "
+                        sSql = "'' AS SIRSK_BNR_CD3 "
                         Exit Select
                     End If
                     sSql = PI_ColNm
 
-                Case "TOKSK_BNR_CD4"
+                Case "SIRSK_BNR_CD4"
 
                     ListTemp = PI_ListCopyMst.Where(Function(copyMst) copyMst.sTableNm = "M41_SIRSK_BNR").Select(Function(copyMst) copyMst).ToList
                     If ListTemp.Count = 0 Then
-                        sSql = "'' AS TOKSK_BNR_CD4 "
+                        sSql = "'' AS SIRSK_BNR_CD4 "
                         Exit Select
                     End If
                     sSql = PI_ColNm
 
-                Case "TOKSK_BNR_CD5"
+                Case "SIRSK_BNR_CD5"
 
                     ListTemp = PI_ListCopyMst.Where(Function(copyMst) copyMst.sTableNm = "M41_SIRSK_BNR").Select(Function(copyMst) copyMst).ToList
                     If ListTemp.Count = 0 Then
-                        sSql = "'' AS TOKSK_BNR_CD5 "
+                        sSql = "'' AS SIRSK_BNR_CD5 "
                         Exit Select
                     End If
                     sSql = PI_ColNm
@@ -1539,6 +1539,13 @@ NextStep:
             PO_ErrMsg = ""
 
             sqlstr.Length = 0
+            sqlstr.AppendLine("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @KAISYA_CD")
+            If gcnnMain.RunSql(sqlstr.ToString, 0, New System.Data.SqlClient.SqlParameter("@KAISYA_CD", MDL_C01_Main.m_NewKaisyaCd)) <> 0 Then
+                PO_ErrMsg = "請求先残高登録マスタの削除に失敗しました"
+                Exit Try
+            End If
+
+            sqlstr.Length = 0
             sqlstr.AppendLine("INSERT INTO M63_SEQSK_ZAN( ")
             sqlstr.AppendLine("KAISYA_CD, ")
             sqlstr.AppendLine("SEQSK_CD, ")
@@ -1598,6 +1605,13 @@ NextStep:
 
         Try
             PO_ErrMsg = ""
+
+            sqlstr.Length = 0
+            sqlstr.AppendLine("DELETE FROM M64_SIHSK_ZAN WHERE KAISYA_CD = @KAISYA_CD")
+            If gcnnMain.RunSql(sqlstr.ToString, 0, New System.Data.SqlClient.SqlParameter("@KAISYA_CD", MDL_C01_Main.m_NewKaisyaCd)) <> 0 Then
+                PO_ErrMsg = "支払先残高登録マスタの削除に失敗しました"
+                Exit Try
+            End If
 
             sqlstr.Length = 0
             sqlstr.AppendLine("INSERT INTO M64_SIHSK_ZAN( ")
