@@ -74,15 +74,16 @@ Module Com07
             Select Case PI_Kbn
                 Case Com07_RoundKbn.UpTwoStage
                     PI_Kbn = Com07_RoundKbn.Up
-                    ' The first stage reuses this function one place deeper, and PI_Kbn is already
-                    ' the plain method by then, so the second stage is ordinary rounding.
+                    ' The first stage reuses this function on the value scaled by ten, which is one
+                    ' place deeper, and PI_Kbn is already the plain method by then, so the second
+                    ' stage is ordinary rounding.
                     If PI_IsYuko2danMarume Then
-                        PI_Num = CDec(COM07_RoundDecimal(PI_Num, PI_Place + 1, PI_Kbn))
+                        PI_Num = CDec(COM07_RoundDecimal(PI_Num * 10, PI_Place, PI_Kbn)) / 10
                     End If
                 Case Com07_RoundKbn.UpDown_2dan
                     PI_Kbn = Com07_RoundKbn.UpDown
                     If PI_IsYuko2danMarume Then
-                        PI_Num = CDec(COM07_RoundDecimal(PI_Num, PI_Place + 1, PI_Kbn))
+                        PI_Num = CDec(COM07_RoundDecimal(PI_Num * 10, PI_Place, PI_Kbn)) / 10
                     End If
             End Select
 
@@ -243,7 +244,11 @@ exit_Com07_RoundDecimal:
                         ' Example: 0.001234 at 2 significant digits has its first non-zero digit
                         ' at position 3, so it is rounded to 4 places, giving 0.0012.
                         W_Keta = W_Keta + PI_Keta - 1  '現在OP処理中の最上位有効数字の位置判定
-                        W_RtnNum = COM07_MarumeEx(WS_Num, W_Keta)
+                        If W_Keta > 12 Then
+                            W_RtnNum = Math.Round(WS_Num, Math.Min(W_Keta, 28))
+                        Else
+                            W_RtnNum = COM07_MarumeEx(WS_Num, W_Keta)
+                        End If
                     Else        '小数部分が０の時
                         W_RtnNum = WS_Num    '丸めは行わず、そのまま返す
                     End If
@@ -262,11 +267,11 @@ exit_Com07_RoundDecimal:
                     W_One = Mid(W_StrSyosu, PI_Keta + 1, 1)
 
                     Select Case W_One
-                        ' A first dropped digit of 5 keeps the result when the last kept digit is
-                        ' even and raises it when odd: 2.5 gives 2, 3.5 gives 4, 0.125 at 2 places
-                        ' gives 0.12.
+                        ' A first dropped digit of 5 with only zeros after it keeps the result when
+                        ' the last kept digit is even and raises it when odd: 2.5 gives 2, 3.5
+                        ' gives 4, 0.125 at 2 places gives 0.12.
                         Case "5"
-                            If W_Syosu_Keta >= PI_Keta + 1 Then
+                            If Replace(Mid(W_StrSyosu, PI_Keta + 2), "0", "") = "" Then
                                 If PI_Keta = 0 Then     '０が指定された場合
                                     ' At 0 places the last kept digit is the units digit of the
                                     ' integer part.
