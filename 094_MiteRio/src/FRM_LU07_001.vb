@@ -82,12 +82,12 @@ Public Class FRM_LU07_001
                     If Param = CStr(FormWindowState.Maximized) Then
                         '前回最大化だったら最大化
                         Me.WindowState = FormWindowState.Maximized
-                    ElseIf Param = CStr(FormWindowState.Normal) Then
+                    ElseIf Param = CStr(FormWindowState.Minimized) Then
                         'あとで設定
                     Else
                         '画面サイズ
                         If (Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", Param)) = 0 And Param <> "" Then
-                            ' Reached for any saved state other than Maximized or Normal. CInt
+                            ' Reached for any saved state other than Maximized or Minimized. CInt
                             ' throws on non-numeric text, which skips the rest of the setup and
                             ' sets DialogResult to Abort through the Catch and Finally below.
                             Me.Width = CInt(Param)
@@ -987,16 +987,19 @@ ShowErr:
             Dim frmPreview As FRM_COM01_Preview
             frmPreview = New FRM_COM01_Preview(C_XLS_SHEET_NM, FK01.gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, strDefPrinterKind)
 
-            frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+            Try
+                frmPreview.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
 
-            '印刷プレビュー
-            If chkPreview.Checked Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-            frmPreview.Dispose()
-            frmPreview = Nothing
+                '印刷プレビュー
+                If chkPreview.Checked Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End Try
 
         Catch ex As Exception
             Dim str As StackFrame
@@ -1245,7 +1248,7 @@ ShowErr:
 
                 For j = 0 To drs.Length - 1
                     '２ページ目以降ならば、改頁させる　（対象行が溢れならば改頁）
-                    If j <> 0 And Not j = drs.Length - 1 Then
+                    If j <> 0 Then
                         KaiPage(1)
                     End If
                     '明細行数を増やしたと同時に、ページを飛ばすのであればそのページ最終行を現在はターゲットとしている
