@@ -72,6 +72,7 @@ Public Class FRM_M55_001
     ''' Set on mouse-down so that spdMeisai_Enter leaves focus placement to the clicked cell.
     ''' </summary>
     Private m_SpdMouseDownFlg As Boolean = False
+    Private m_EditorScrollOutFlg As Boolean = False
 
     Private m_mode As MyMode          '画面モード
 
@@ -520,7 +521,7 @@ Public Class FRM_M55_001
     End Sub
 
     Private Sub spdMeisai_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdMeisai.LeftChange
-        If Not m_curEditor Is Nothing Then
+        If Not m_curEditor Is Nothing OrElse m_EditorScrollOutFlg Then
             ' The first four columns are frozen and do not move when scrolled sideways, so only
             ' editors beyond them need moving.
             If m_curCol >= spdMeisai.ActiveSheet.FrozenColumnCount Then
@@ -534,7 +535,7 @@ Public Class FRM_M55_001
     End Sub
 
     Private Sub spdMeisai_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMeisai.TopChange
-        If Not m_curEditor Is Nothing Then
+        If Not m_curEditor Is Nothing OrElse m_EditorScrollOutFlg Then
             If m_curRow >= spdMeisai.ActiveSheet.FrozenRowCount Then
                 ResizeEditor()
             End If
@@ -618,11 +619,13 @@ Public Class FRM_M55_001
             ' hidden, which also writes its value back to the cell, and it is shown again when the
             ' cell returns.
             If .Left <= 0 Or .Top <= 0 Then
+                If Not m_curEditor Is Nothing Then m_EditorScrollOutFlg = True
                 HideEditor()
                 Exit Sub
             End If
 
             If m_curEditor Is Nothing Then
+                m_EditorScrollOutFlg = False
                 ShowEditor(m_curRow, m_curCol)
                 Exit Sub
             End If
@@ -1528,11 +1531,13 @@ STP_END:
                 End If
 
                 If m_allHin = False Then
-                    ' The last row is the blank input row and is skipped. Only new, undeleted rows
-                    ' are checked, because loaded rows cannot change their product code.
-                    For intR = 0 To .RowCount - 2
+                    ' The last row is the blank input row and is checked only once it has been
+                    ' edited. Only new, undeleted rows are checked, because loaded rows cannot
+                    ' change their product code.
+                    For intR = 0 To .RowCount - 1
                         If CBool(.Cells(intR, enmCol.DelBtn).Value) = False AndAlso _
-                                CType(.Cells(intR, enmCol.Cnter).Value, Integer) = -1 Then
+                                CType(.Cells(intR, enmCol.Cnter).Value, Integer) = -1 AndAlso _
+                                (intR < .RowCount - 1 OrElse CInt(.Cells(intR, enmCol.HenkoFlg).Value) = 1) Then
 
                             If .Cells(intR, enmCol.HinCd).Text = "" Then
                                 strErr = "商品ｺｰﾄﾞを入力して下さい。"
@@ -1844,7 +1849,7 @@ STP_END:
             ' Once the worker starts, bgWorkerHyoji_RunWorkerCompleted re-enables the form instead
             ' of Finally.
             blnF5AsyncStarted = True
-            bgWorkerHyoji.RunWorkerAsync()
+            bgWorkerHyoji.RunWorkerAsync(cboSortOrder.SelectedIndex)
 
         Catch ex As Exception
             strErr = ex.Message & vbCrLf & vbCrLf _
@@ -1874,27 +1879,28 @@ STP_END:
             '抽出条件の設定
             m_clsSirTnk.m_Joken.Initialize()
             m_clsSirTnk.m_Joken.SirskCd = m_sirskCd
-            If cboTnkFl.SelectedIndex = 0 Then
+            If m_gtankaFl = "P" Then
                 m_clsSirTnk.m_Joken.GTankaFl = "P"
             Else
                 m_clsSirTnk.m_Joken.GTankaFl = "K"
             End If
             m_clsSirTnk.m_Joken.AllHin = m_allHin
             m_clsSirTnk.m_Joken.UseKakeRate = m_useKakeRate
-            ' SelectedIndex is passed straight through, matching enmSortOrder and the designer's
-            ' item order: code, kana, registration, then category and code.
-            m_clsSirTnk.m_Joken.Junjo = cboSortOrder.SelectedIndex
+            ' SelectedIndex arrives as the worker argument and is passed straight through, matching
+            ' enmSortOrder and the designer's item order: code, kana, registration, then category
+            ' and code.
+            m_clsSirTnk.m_Joken.Junjo = CInt(e.Argument)
 
             '仕入先別商品単価データの取得
             Rtn = m_clsSirTnk.GetSirskTnk(m_sirskTnk, strErr)
             ' A return value of 15 means no data. Without the all-products option an empty list is
             ' still shown so rows can be added. With it, finding no products at all is an error.
             If Rtn <> 0 Then
-                If Rtn = 15 AndAlso Not Me.chkAllHin.Checked Then
+                If Rtn = 15 AndAlso Not m_allHin Then
                     '全品選択でないときはデータなしでも続行
                 Else
                     If Rtn = 15 Then
-                        MessageBox.Show("商品マスタにデータが登録されていません", C_PG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("商品マスタにデータが登録されていません", C_PG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
                     End If
                     ' Leaving here keeps Result at -255, which sends the screen to InitErr mode.
                     Exit Sub
@@ -1908,7 +1914,7 @@ STP_END:
               & New StackTrace().GetFrame(0).GetMethod().Name
         Finally
             If strErr <> "" Then
-                MessageBox.Show(strErr, C_PG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(strErr, C_PG_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Sub
