@@ -411,14 +411,14 @@ Partial Public Class FRM_LU10_001
 
                 End If
 
-                m_frmSyori.ShowProgress(4, 0, 1)
+                m_frmSyori.ShowProgress(3, 0, 1)
                 iRtn = Insert_R13_KAISYU_YOTEI(strSvrTime, strMsg, strErrMsg)
                 If iRtn <> 0 Then
                     Exit Sub
                 End If
 
                 'Progress表示
-                m_frmSyori.ShowProgress(5, 0, 3)
+                m_frmSyori.ShowProgress(4, 0, 3)
                 '請求書データを一旦クリア
                 iRtn = Delete_LU10_SEIQ(gstrKaiCd, Trim(CType(cboJigyou.SelectedItem.Tag, String)), strErrMsg)
                 If iRtn <> 0 Then
@@ -432,7 +432,7 @@ Partial Public Class FRM_LU10_001
                 End If
 
                 'Progress表示
-                m_frmSyori.CountUp(5)
+                m_frmSyori.CountUp(4)
                 Application.DoEvents()
 
                 If m_frmSyori.CancelClicked Then
@@ -447,7 +447,7 @@ Partial Public Class FRM_LU10_001
                 End If
 
                 'Progress表示
-                m_frmSyori.CountUp(5)
+                m_frmSyori.CountUp(4)
                 Application.DoEvents()
 
                 If m_frmSyori.CancelClicked Then
