@@ -347,6 +347,7 @@ Public Class CLS_M29_Tanto
             'A-1.主キーとなる値を，検索条件構造体にセットする
             m_Joken.CodeFrom = PI_Cd
             m_Joken.CodeTo = PI_Cd
+            m_Joken.UseFilter = PI_SiyoKbn
             'B-2.SQL文の作成
             strSQL = ""
             strSQL = FncMakeSqlRead()
@@ -401,6 +402,8 @@ Public Class CLS_M29_Tanto
         Dim Com01Err As Com01Def.Com01Err
         Dim strSQL As String
 
+        Dim bolTrnStartFlag As Boolean = False
+
         FncInsert = -255
 
         Try
@@ -412,6 +415,7 @@ Public Class CLS_M29_Tanto
                     PO_ErrMsg = "トランザクションの開始に失敗しました。"
                     Exit Try
                 End If
+                bolTrnStartFlag = True
             End If
 
             'B-2 SQL文の作成
@@ -485,6 +489,7 @@ Public Class CLS_M29_Tanto
             'B-5 コミットの設定がTrueならコミット
             If PI_CanCommit = True Then
                 Database.Commit()
+                bolTrnStartFlag = False
             End If
             'B-6 処理結果を返す(0)
             FncInsert = 0
@@ -495,6 +500,11 @@ Public Class CLS_M29_Tanto
                         & sf.GetMethod().Name
         Finally
             '例外の発生に拘わらず必ず処理される
+            If FncInsert <> 0 And PI_CanCommit = True And bolTrnStartFlag = True Then
+                'コミットの設定がTrueの場合、ロールバック
+                Database.RollBack()
+                bolTrnStartFlag = False
+            End If
         End Try
     End Function
 
