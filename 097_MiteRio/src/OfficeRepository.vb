@@ -837,7 +837,7 @@ Public Class OfficeRepository
             Deletelists.Add(Deletelist)
 
             Deletelist = New typDelCheck
-            Deletelist.SetValue("R12_SEIQ", "得意先売上入金累計", "JIGYOU_CD")                          'V1.2
+            Deletelist.SetValue("R11_URINYUKN", "得意先売上入金累計", "JIGYOU_CD")                          'V1.2
             Deletelists.Add(Deletelist)
 
             Deletelist = New typDelCheck
