@@ -473,6 +473,8 @@ Partial Public Class StaffMasterForm
                 ' When the user is neither 9999 nor the row's owner, no editor is assigned and the
                 ' cell stays read-only.
                 If gstrInpMan.Trim = "9999" Or gstrInpMan.Trim = spdMaster.ActiveSheet.Cells(m_curRow, 4).Text.Trim Then
+                    txtItiranTanPass.MaxLength = 8
+                    txtItiranTanPass.Format = "Aa9"
                     m_curEditor = txtItiranTanPass
                 End If
             Case 10 'メールアドレス
