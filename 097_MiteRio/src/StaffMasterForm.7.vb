@@ -615,13 +615,13 @@ Partial Public Class StaffMasterForm
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "メールアドレス"
-                    rec.SqlColNm = "PASS"
+                    rec.SqlColNm = "MAIL"
                     rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
                     rec.Initialize()
                     rec.JpnColNm = "メールアカウント"
-                    rec.SqlColNm = "PASS"
+                    rec.SqlColNm = "MAIL_ACCOUNT"
                     rec.XlsDataType = MstDef.defMstListExcelFormat.xlText
                     rec.checked = False
                     .Add(rec)
@@ -665,6 +665,7 @@ Partial Public Class StaffMasterForm
                                      ByRef PI_FileNm As String, _
                                      ByRef PO_ErrMsg As String) As Integer
         Dim dsData As DataSet = Nothing
+        Dim cEpH As OfficeOpenXml.ExcelPackage = Nothing
         Dim intSqlRtn As Integer
         Dim intRow As Integer
 
@@ -694,7 +695,6 @@ Partial Public Class StaffMasterForm
 
             'EXCEL作成開始'--------------------------------------------------
             Dim FilInf As System.IO.FileInfo
-            Dim cEpH As OfficeOpenXml.ExcelPackage
             Dim sSheet1 As OfficeOpenXml.ExcelWorksheet
             FilInf = New System.IO.FileInfo(PI_FileNm)
             ' An existing file is deleted first. FileInfo caches Exists, so a new instance is made
@@ -779,6 +779,10 @@ Partial Public Class StaffMasterForm
             If Not dsData Is Nothing Then
                 dsData.Dispose()
                 dsData = Nothing
+            End If
+            If Not cEpH Is Nothing Then
+                cEpH.Dispose()
+                cEpH = Nothing
             End If
         End Try
 
