@@ -913,8 +913,8 @@ Public Class CLS_M24_Koza
 
         ' Looks for the code in each table and column of the list below. The first table with a
         ' matching row stops the check, and its name goes into PO_ErrMsg. Success is returned only
-        ' when every query returns no rows; both an in-use result and a failed query keep the
-        ' system-error status.
+        ' when every query returns no rows; an in-use result returns 15, and a failed query keeps
+        ' the system-error status.
         Dim RtnSts As Integer = Com01.RTN_ERR_SYSTEM    'メソッドの戻り値
         Dim cErr As Com01Def.Com01Err                   'com01から受け取るエラーコード
         Dim SqlSt As String                             'SQL文
@@ -983,6 +983,7 @@ Public Class CLS_M24_Koza
                     PO_ErrMsg = "この口座は使用されているため削除できません(" & typDelLst(I).tblJpnNm _
                               & "　口座コード[" & PI_DelCd & "])"
                     'データあり(削除不可)
+                    RtnSts = 15
                     Exit Try
                 ElseIf cErr <> Com01Def.Com01Err.Inv Then
                     PO_ErrMsg = "使用チェックに失敗しました(" & typDelLst(I).tblJpnNm _
