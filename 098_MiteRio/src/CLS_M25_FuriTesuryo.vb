@@ -499,9 +499,9 @@ Public Class CLS_M25_FuriTesuryo
     End Function
 
     ''' <summary>
-    ''' Deletes every row of one account code for the current company. No transaction is begun here,
-    ''' so tran stays False and the Finally block never rolls back. With PI_CanCommit False the
-    ''' caller's transaction covers the delete.
+    ''' Deletes every row of one account code for the current company. With PI_CanCommit True a
+    ''' transaction is begun here, and the Finally block rolls it back on failure. With PI_CanCommit
+    ''' False the caller's transaction covers the delete.
     ''' </summary>
     Public Function FncDelete(ByVal PI_Cd As String, ByRef PI_CanCommit As Boolean, ByRef PO_ErrMsg As String) As Integer
         Dim Com01Result As Com01Def.Com01Err
@@ -516,6 +516,15 @@ Public Class CLS_M25_FuriTesuryo
             sql.AppendLine(" WHERE ")
             sql.AppendLine(" KOZA_CD = '" & Replace(PI_Cd, "'", "''") & "' AND ")
             sql.AppendLine(" KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' ")
+
+            If PI_CanCommit = True Then
+                Com01Result = Me.m_Com01.BeginTrans()
+                If Com01Result <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Try
+                End If
+                tran = True
+            End If
 
 
             Com01Result = Me.m_Com01.RunSql(sql.ToString, 0)
