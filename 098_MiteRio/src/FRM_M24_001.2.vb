@@ -401,7 +401,7 @@ Partial Public Class FRM_M24_001
                     '削除チェックが入っている場合グレーを表示
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow  '行の色変更
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow  '行の色変更
                 Else
                     '行をアンロックする(背景色を押せる色に変更)
                     If SetSpdCellLock(PI_Row, PI_Row, Err_Str) < 0 Then Exit Sub
