@@ -115,8 +115,8 @@ Partial Public Class FRM_M24_001
                             If (m_canUseYayoi Or m_canUseBugyo Or m_canUseBugyo_i Or m_canUseDaijin) = True Then
                                 Dim wkHjo As New hjoCheck
                                 ' Only one code is kept per row. It comes from the first enabled
-                                ' software in the order Yayoi, Bugyo, Bugyo_i, Daijin. Every
-                                ' per-software check below searches this same list.
+                                ' software in the order Yayoi, Bugyo, Bugyo_i, Daijin. The checks
+                                ' below use the listed rows and read each row's column for their software.
                                 If m_canUseYayoi = True Then
                                     wkHjo.hjoCd = .Cells(i, 16).Text
                                 ElseIf m_canUseBugyo = True Then
@@ -427,7 +427,7 @@ Partial Public Class FRM_M24_001
 
                     '　⇒　他の行と使用補助科目のチェック
                     '　⇒　他の行が使用している場合は確認メッセージを表示
-                    dupliIdx = PI_HjoList.FindIndex(AddressOf FindSameHjoIdx)
+                    dupliIdx = HjoListForCol(PI_HjoList, 17).FindIndex(AddressOf FindSameHjoIdx)
                     If dupliIdx <> -1 Then
                         '使用中の行が見つかった！！
                         wkStr = .Cells(PI_HjoList(dupliIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(dupliIdx).rowIdx, 3).Text
@@ -511,7 +511,7 @@ Partial Public Class FRM_M24_001
 
                     '　⇒　他の行と使用補助科目のチェック
                     '　⇒　他の行が使用している場合は確認メッセージを表示
-                    dupliIdx = PI_HjoList.FindIndex(AddressOf FindSameHjoIdx)
+                    dupliIdx = HjoListForCol(PI_HjoList, 18).FindIndex(AddressOf FindSameHjoIdx)
                     If dupliIdx <> -1 Then
                         '使用中の行が見つかった！！
                         wkStr = .Cells(PI_HjoList(dupliIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(dupliIdx).rowIdx, 3).Text
@@ -595,7 +595,7 @@ Partial Public Class FRM_M24_001
 
                     '　⇒　他の行と使用補助科目のチェック
                     '　⇒　他の行が使用している場合は確認メッセージを表示
-                    dupliIdx = PI_HjoList.FindIndex(AddressOf FindSameHjoIdx)
+                    dupliIdx = HjoListForCol(PI_HjoList, 19).FindIndex(AddressOf FindSameHjoIdx)
                     If dupliIdx <> -1 Then
                         '使用中の行が見つかった！！
                         wkStr = .Cells(PI_HjoList(dupliIdx).rowIdx, 2).Text & " " & .Cells(PI_HjoList(dupliIdx).rowIdx, 3).Text
@@ -635,6 +635,20 @@ Partial Public Class FRM_M24_001
         ' Only another row counts as a match. This reads m_targetHjo instead of taking a
         ' parameter, so m_targetHjo must be set just before each FindIndex call.
         Return (item.rowIdx <> m_targetHjo.rowIdx) And (item.hjoCd = m_targetHjo.hjoCd)
+    End Function
+
+    ''' <summary>
+    ''' 選択補助科目情報リストの各行について、指定列の補助科目を持つリストを作成（順序は同じ）
+    ''' </summary>
+    Private Function HjoListForCol(ByVal PI_HjoList As List(Of hjoCheck), ByVal PI_Col As Integer) As List(Of hjoCheck)
+        Dim wkList As New List(Of hjoCheck)
+        For Each item As hjoCheck In PI_HjoList
+            Dim wkHjo As New hjoCheck
+            wkHjo.hjoCd = spdMaster.ActiveSheet.Cells(item.rowIdx, PI_Col).Text
+            wkHjo.rowIdx = item.rowIdx
+            wkList.Add(wkHjo)
+        Next
+        Return wkList
     End Function
 
     ''' <summary>
