@@ -175,10 +175,12 @@ Public Class FRM_M24_002
             Me.m_kozacd = Me.txtKozaCd.Text
 
             '一覧の初期表示
-            FncShowItiran()
+            If FncShowItiran() = 0 Then
 
-            '画面ステータスを変更（初期表示）
-            SubChangeMode(MyMode.Init)
+                '画面ステータスを変更（初期表示）
+                SubChangeMode(MyMode.Init)
+
+            End If
 
         Catch ex As Exception
 
@@ -264,7 +266,9 @@ Public Class FRM_M24_002
             End If
 
             '画面ステータスを変更（初期表示）
-            SubChangeMode(MyMode.Init)
+            If m_mode <> MyMode.InitErr Then
+                SubChangeMode(MyMode.Init)
+            End If
 
 
         Catch ex As Exception
@@ -1072,7 +1076,7 @@ Public Class FRM_M24_002
                                                 SpdComm.genmCellState.UnEditable_Skip)
 
                     .Cells(PI_Row, 1, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
 
                     ' Marking a row for deletion counts as a change and enables F5 and F6.
                     SubChangeMode(MyMode.Add)
@@ -1958,7 +1962,11 @@ Public Class FRM_M24_002
 
                     '重複がないか調査
                     If CBool(.Cells(i, enmCol.DelBtn).Value) = False Then
-                    If CDec(.Cells(i, enmCol.ToKin).Value) = CDec(.Cells(i + 1, enmCol.ToKin).Value) Then
+                    Dim j As Integer = i + 1
+                    Do While j < .RowCount - 1 AndAlso CBool(.Cells(j, enmCol.DelBtn).Value)
+                        j += 1
+                    Loop
+                    If CDec(.Cells(i, enmCol.ToKin).Value) = CDec(.Cells(j, enmCol.ToKin).Value) Then
                         strMsg = "同じ振込金額は１行しか設定できません"
                         intRow = i
                         intCol = enmCol.ToKin
@@ -2220,7 +2228,7 @@ Public Class FRM_M24_002
             Dim intRtn As Integer = -255
 
             'データ更新処理
-            intRtn = KousinFuritesuryo()
+            intRtn = CInt(Me.Invoke(New Func(Of Integer)(AddressOf KousinFuritesuryo)))
 
             e.Result = intRtn
 
