@@ -399,11 +399,11 @@ Public Class FRM_M24_003
             ' The file is overwritten, not appended, and always written as Shift_JIS.
             Using wWriter As New System.IO.StreamWriter(PI_FileNm, False, System.Text.Encoding.GetEncoding("shift_jis"))
                 If PI_ColTitle = True Then
-                    ' The header row is joined with a tab, while data rows use PI_Kugiri.
+                    ' The header row is joined with PI_Kugiri, the same as the data rows.
                     wLine = ""
                     For wCols = 0 To PI_OutList.Count - 1
                         If wCols <> 0 Then
-                            wLine &= vbTab
+                            wLine &= PI_Kugiri
                         End If
                         wLine &= PI_OutList(wCols).JpnColNm
                     Next
@@ -636,6 +636,10 @@ Public Class FRM_M24_003
             If wDsData IsNot Nothing Then
                 wDsData.Dispose()
                 wDsData = Nothing
+            End If
+            If ep IsNot Nothing Then
+                ep.Dispose()
+                ep = Nothing
             End If
             Try
                 '処理中画面を閉じる 
