@@ -297,15 +297,16 @@ Module OperatingSettings
                         If Update_R31_SOUKO_HIN(PI_ValNew(intCnt), PO_ErrMsg) < 0 Then Exit Try
 
                     Case "WR_OPTION"
-                        ' WR_OPTION "0" disables F92 and F93, and any other value enables them.
+                        ' WR_OPTION is kept per company: "0" disables F92 and F93 for this company, and
+                        ' any other value enables them.
                         Dim astrPgid() As String = {"F92", "F93"}
                         If PI_ValNew(intCnt) = "0" Then
                             For intCnt2 As Integer = 0 To astrPgid.Length - 1
-                                If Update_C12_PROGRAM("", astrPgid(intCnt2), 0, PO_ErrMsg) < 0 Then Exit Try
+                                If Update_C12_PROGRAM(gstrKaiCd, astrPgid(intCnt2), 0, PO_ErrMsg) < 0 Then Exit Try
                             Next
                         Else
                             For intCnt2 As Integer = 0 To astrPgid.Length - 1
-                                If Update_C12_PROGRAM("", astrPgid(intCnt2), 1, PO_ErrMsg) < 0 Then Exit Try
+                                If Update_C12_PROGRAM(gstrKaiCd, astrPgid(intCnt2), 1, PO_ErrMsg) < 0 Then Exit Try
                             Next
                         End If
 
@@ -433,10 +434,12 @@ Module OperatingSettings
             strSQL &= " INPMAN = '" & gstrInpMan & "', "
             strSQL &= " CNTER = CNTER+1 "
             strSQL &= "WHERE "
-            strSQL &= " PG_ID = '" & Replace(PI_Pgid, "'", "''") & "' AND "
-            ' The update always filters by gstrKaiCd. PI_kaisyaCd only narrows the lock query, so
-            ' passing "" locks every company's row but updates only the current company's.
-            strSQL &= " KAISYA_CD = '" & gstrKaiCd & "' "
+            strSQL &= " PG_ID = '" & Replace(PI_Pgid, "'", "''") & "' "
+            ' A blank company code drops the KAISYA_CD filter, so passing "" locks and updates
+            ' the program's rows for every company.
+            If PI_kaisyaCd.Trim <> "" Then
+                strSQL &= " AND KAISYA_CD = '" & Replace(PI_kaisyaCd.Trim, "'", "''") & "' "
+            End If
             ' Only a negative result fails, so a PG_ID with no row for this company still returns
             ' 0. The settings updates are stricter and require a row count.
             If gcnnMain.RunSql(strSQL, intRecAffected) < 0 Then
