@@ -80,7 +80,7 @@ Partial Public Class OperationSettingsForm
             pnlKaikei.Visible = False
             RadioButton2.BackColor = gcolorButtonBack
             pnlHyoji.Visible = True
-            RadioButton3.BackColor = gcolorButtonBack
+            RadioButton3.BackColor = Me.m_colorSelected
             Me.ActiveControl = Me._displaySpread
             lblSetumei.Visible = False
         End If
