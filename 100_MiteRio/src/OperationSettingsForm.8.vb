@@ -428,6 +428,9 @@ Partial Public Class OperationSettingsForm
         MDL_C15_Main.m_listHikazeiSirCd.Clear()
         Dim lstKazei As New List(Of CLS_M01_Kazei.gtypKazeiHd)
         MDL_C15_Main._taxCalculator.GetMstLst(lstKazei, False, errMsg, True)
+        If errMsg <> "" Then
+            MessageBox.Show(errMsg, "運用設定", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
         For i As Integer = 0 To lstKazei.Count - 1
             ' Each sales row goes into both the taxable and the non-taxable sales lists, and each
             ' purchase row into both purchase lists. Rows with any other ZEIBUN are skipped. Only
