@@ -1046,7 +1046,8 @@ Public Class CLS_M50_Souko
     '機能:倉庫が使用されているかのチェック
     '引数:PI_DelCd：削除チェックする倉庫コード
     '    :PO_ErrMsg    :メッセージ文字列
-    '戻り:-255          :例外エラー発生、または他データで使用されている
+    '戻り:-255          :例外エラー発生
+    '    :15            :他データで使用されている
     '     0             :正常終了
     '機能説明:
     '*******************************************************************************
@@ -1141,6 +1142,7 @@ Public Class CLS_M50_Souko
                 'エラーチェック
                 If wResult = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この倉庫は使用されているため削除できません(" & wChk(ii).TableDisplayName & "　倉庫コード[" & PI_DelCd & "])"
+                    FncDeleteCheck = 15
                     Exit Try
 
                 ElseIf wResult <> Com01Def.Com01Err.Inv Then
