@@ -299,6 +299,8 @@ Public Class CLS_M55_SirskTnk
             Else
                 SQLstr = SQLstr & " HN.HURI_CASE_TNK_NUKI AS HURI_TNK_NUKI, "
                 SQLstr = SQLstr & " HN.HURI_CASE_TNK_KOMI AS HURI_TNK_KOMI, "
+                SQLstr = SQLstr & " 0 AS HSIR_TNK_NUKI, "
+                SQLstr = SQLstr & " 0 AS HSIR_TNK_KOMI, "
             End If
 
             SQLstr = SQLstr & " IsNull(HNB.HIN_BNR_NM,'') AS HIN_BNR_NM1, "
@@ -404,6 +406,8 @@ Public Class CLS_M55_SirskTnk
             Else
                 SQLstr &= " HN.HURI_CASE_TNK_NUKI AS HURI_TNK_NUKI, "
                 SQLstr &= " HN.HURI_CASE_TNK_KOMI AS HURI_TNK_KOMI, "
+                SQLstr &= " 0 AS HSIR_TNK_NUKI, "
+                SQLstr &= " 0 AS HSIR_TNK_KOMI, "
             End If
 
             SQLstr &= " IsNull(HNB.HIN_BNR_NM,'') AS HIN_BNR_NM1, "
@@ -489,6 +493,8 @@ Public Class CLS_M55_SirskTnk
             Else
                 SQLstr &= " HN.HURI_CASE_TNK_NUKI AS HURI_TNK_NUKI, "
                 SQLstr &= " HN.HURI_CASE_TNK_KOMI AS HURI_TNK_KOMI, "
+                SQLstr &= " 0 AS HSIR_TNK_NUKI, "
+                SQLstr &= " 0 AS HSIR_TNK_KOMI, "
             End If
 
             SQLstr &= " IsNull(HNB.HIN_BNR_NM,'') AS HIN_BNR_NM1, "
