@@ -283,7 +283,9 @@ Public Class FRM_C22_001
         If Not m_prevRad Is Nothing Then
             m_filePath(m_prevRad.Tag) = txtFilePath.Text
         End If
-        WriteIni()
+        If m_mode = MyMode.Init Then
+            WriteIni()
+        End If
     End Sub
 
     '=========================================================================================
@@ -577,6 +579,10 @@ Public Class FRM_C22_001
         Finally
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "伝票インポート", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
+            If frm IsNot Nothing Then
+                frm.Dispose()
+                frm = Nothing
             End If
         End Try
     End Sub
