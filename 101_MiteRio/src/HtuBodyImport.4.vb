@@ -385,9 +385,9 @@ Partial Module HtuBodyImport
                                         End If
                                     End If
                                     SlipImportHelpers.AddToImpErrLst(m_ImpDataErrLst, CInt(dt1.Rows(intLpCntHtu)("RowIdxInTxtFile")), PO_sLineArray(CInt(dt1.Rows(intLpCntHtu)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo Label_SetNextRow2
                                 End If
                             Next
+                            GoTo Label_SetNextRow2
 
                             ' エラーリストにエラーがある場合、かつAllErrタイプの場合、Addしない
                             If m_ImpDataErrLst.Count <> 0 AndAlso SlipImportHelpers.m_joken.TorikomiErrType = SlipImportHelpers.enmTorikomiErrType.AllErr Then
