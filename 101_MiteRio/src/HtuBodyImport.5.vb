@@ -136,7 +136,7 @@ Partial Module HtuBodyImport
                 If SlipImportHelpers.IsKoumokuSelected("KIN") = True Then
                     PO_BdStruct.KIN = CDec(PO_ImpData("KIN"))           '金額
                 Else
-                    If SlipImportHelpers.AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.JUR, PO_BdStruct.SUR, PO_BdStruct.TANKA,
+                    If Not lw_HasErr AndAlso SlipImportHelpers.AutoCalc_Genka(PO_BdStruct.G_TANKA_FL, PO_BdStruct.JUR, PO_BdStruct.SUR, PO_BdStruct.TANKA,
                                 PO_HdStruct.KNG_HSU_FL, PO_BdStruct.KIN, PO_ErrMsg) <> 0 Then
                         SlipImportHelpers.AddToImpErrLst(m_ImpErrLst, PO_ImpData("RowIdxInTxtFile"), PO_ErrMsg)
                         lw_HasErr = True
