@@ -65,7 +65,7 @@ Partial Module ImportDataMapper
             End If
 
             '破損ファイルチェック
-            If PO_sLineArray.Length < ReadRowStartNo Then
+            If PO_sLineArray.Length <= ReadRowStartNo Then
                 PO_ErrMsg = "テキストファイル内に取込可能なデータがありません。"
                 Exit Try
             End If
