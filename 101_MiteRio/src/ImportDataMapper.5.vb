@@ -334,6 +334,8 @@ Final:
                         End If
                     Next
 
+                    LW_IsErr_IkkatsuHantei = False
+
                     '締め日の再計算
                     If Not CInt(LW_dt.Rows(I)("SirskLstIdx")) < 0 Then
                         ' The closing date is recalculated from the supplier master before the
@@ -443,9 +445,9 @@ Final:
 
                                     '該当データを出力
                                     Call AddToImpErrLst(m_ImpDataErrLst, CInt(LW_dt.Rows(KK)("RowIdxInTxtFile")), PO_sLineArray(CInt(LW_dt.Rows(KK)("RowIdxInTxtFile")) - 1).ToString)
-                                    GoTo CONTINUE_I
                                 End If
                             Next
+                            GoTo CONTINUE_I
 
                             If m_ImpDataErrLst.Count <> 0 Then
                                 If m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
