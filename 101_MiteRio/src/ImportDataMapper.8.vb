@@ -74,6 +74,8 @@ Partial Module ImportDataMapper
             If BeanProcFl = True Then
                 'アコーディオン計算を行った
                 For ZeiritIdx As Integer = 0 To SlipImportHelpers.g_TotalByZeirit.Count - 1
+                    GenErr = False
+                    KasiErr = False
                     ' 0% rates get no remainder here and no tax line below.
                     If SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).ZEIRIT <> 0 Then          '消費税0%以外
                         For Meisaiidx As Integer = 0 To PO_HdStruct.Bd.Count - 1
@@ -118,8 +120,11 @@ Partial Module ImportDataMapper
                                             End If
                                         End If
                                     Else
-                                        tBdStruct.ZEIOFF -= SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).HasuuZei
-                                        tBdStruct.ZEI += SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).HasuuZei
+                                        If GenErr = False Then
+                                            tBdStruct.ZEIOFF -= SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).HasuuZei
+                                            tBdStruct.ZEI += SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).HasuuZei
+                                            GenErr = True
+                                        End If
                                         tBdStruct.IKKATUZEI = SlipImportHelpers.g_TotalByZeirit(ZeiritIdx).IKKATUZEI
                                     End If
                                 Else
