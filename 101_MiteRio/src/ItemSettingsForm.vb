@@ -47,7 +47,7 @@ Public Class ItemSettingsForm
             Me.Text = "伝票データインポート 項目設定 （" & SlipImportHelpers.m_SyoriNm(m_taisyo) & "）"
 
             '項目リスト取得
-            SetKoumokuSpd(strErrMsg)
+            If SetKoumokuSpd(strErrMsg) <> 0 Then Exit Sub
 
             strErrMsg = ""
         Catch ex As Exception
@@ -205,30 +205,31 @@ Public Class ItemSettingsForm
                     Exit Sub
                 End If
 
-                Dim frm As New FRM_C22_003
-                If frm.ShowDialog() = DialogResult.OK Then
-                    '同一項目を複数指定されていないかチェック
-                    For i As Integer = 0 To .RowCount - 1
-                        If .Cells(i, enmCol.KoumokuNm).Tag.ToString = frm.m_koumokuID Then
-                            strErrMsg = "指定した項目はすでに選択されています。" & vbCrLf &
-                                           "同一項目を複数指定できません。"
-                            .ActiveRowIndex = i
-                            Exit Sub
+                Using frm As New FRM_C22_003
+                    If frm.ShowDialog() = DialogResult.OK Then
+                        '同一項目を複数指定されていないかチェック
+                        For i As Integer = 0 To .RowCount - 1
+                            If .Cells(i, enmCol.KoumokuNm).Tag.ToString = frm.m_koumokuID Then
+                                strErrMsg = "指定した項目はすでに選択されています。" & vbCrLf &
+                                               "同一項目を複数指定できません。"
+                                .ActiveRowIndex = i
+                                Exit Sub
+                            End If
+                        Next i
+
+                        ' A replacement always marks the row as not required.
+                        .ActiveCell.Tag = frm.m_koumokuID
+                        If frm.m_koumokuID <> "" Then
+                            .ActiveCell.Text = frm.m_koumokuNm
+                            .Cells(.ActiveRowIndex, enmCol.KeyFl).Text = "False"
+                        Else
+                            .ActiveCell.Text = ""
+                            .Cells(.ActiveRowIndex, enmCol.KeyFl).Text = "False"
                         End If
-                    Next i
 
-                    ' A replacement always marks the row as not required.
-                    .ActiveCell.Tag = frm.m_koumokuID
-                    If frm.m_koumokuID <> "" Then
-                        .ActiveCell.Text = frm.m_koumokuNm
-                        .Cells(.ActiveRowIndex, enmCol.KeyFl).Text = "False"
-                    Else
-                        .ActiveCell.Text = ""
-                        .Cells(.ActiveRowIndex, enmCol.KeyFl).Text = "False"
+
                     End If
-
-
-                End If
+                End Using
 
             Catch ex As Exception
                 Dim err As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
@@ -307,12 +308,12 @@ Public Class ItemSettingsForm
         Try
             With spdOutputItem.ActiveSheet
 
-                ' The new row goes directly below the active one. Its Tag is set to "" so
-                ' later Tag.ToString calls work, and ErrCheck blocks OK until an item is
-                ' chosen.
-                Dim intRow As Integer = .ActiveRowIndex + 1
+                ' The new row goes directly below the active one, or first when the sheet is
+                ' empty. Its Tag is set to "" so later Tag.ToString calls work, and ErrCheck
+                ' blocks OK until an item is chosen.
+                Dim intRow As Integer = If(.RowCount = 0, 0, .ActiveRowIndex + 1)
 
-                If .ActiveRowIndex >= 0 And .ActiveRowIndex <= .RowCount - 1 Then
+                If (.ActiveRowIndex >= 0 And .ActiveRowIndex <= .RowCount - 1) Or .RowCount = 0 Then
                     .AddRows(intRow, 1)
                     .Cells(intRow, enmCol.KoumokuNm).Text = ""
                     .Cells(intRow, enmCol.KoumokuNm).Tag = ""
