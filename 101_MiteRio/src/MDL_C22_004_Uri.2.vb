@@ -40,7 +40,7 @@ Partial Module MDL_C22_004_Uri
             _importTable = New DataTable("UriImp")
             If SetData_DataTable(g_labelList_Uri, _importTable, PO_ErrMsg) <> 0 Then GoTo ExitProc
 
-            If PO_sLineArray.Length < idxReadStart Then
+            If PO_sLineArray.Length <= idxReadStart Then
                 '取込可能なデータがありません。
                 PO_ErrMsg = "テキストファイル内に取込可能なデータがありません。"
                 GoTo ExitProc
