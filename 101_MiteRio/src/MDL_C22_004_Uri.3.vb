@@ -1151,10 +1151,11 @@ Partial Module MDL_C22_004_Uri
 
             ' Header columns are appended to the import key in the order the caller passes them.
             ' Each uses the value already stored in the row, so trimmed input and any code cleared
-            ' to "" above are what go into the key. No separator is inserted: "AB" then "C" builds
-            ' the same key as "A" then "BC". This line also runs after every Exit Select. The row
-            ' must have a column named PI_OneKmk.ID even for IDs this Select does not handle.
-            If PI_OneKmk.isHdCol Then PO_strImpKey = PO_strImpKey & PO_newRow.Item(PI_OneKmk.ID).ToString
+            ' to "" above are what go into the key. Each value is preceded by its length and a
+            ' colon, so "AB" then "C" and "A" then "BC" build different keys. This line also runs
+            ' after every Exit Select. The row must have a column named PI_OneKmk.ID even for IDs
+            ' this Select does not handle.
+            If PI_OneKmk.isHdCol Then PO_strImpKey = PO_strImpKey & PO_newRow.Item(PI_OneKmk.ID).ToString.Length.ToString & ":" & PO_newRow.Item(PI_OneKmk.ID).ToString
 
             ' Also reached when row errors were recorded; only the fatal paths and exceptions
             ' bypass this.
