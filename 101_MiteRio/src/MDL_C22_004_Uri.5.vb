@@ -147,6 +147,8 @@ Partial Module MDL_C22_004_Uri
                                 ' row.
                                 GoTo LOT_CHK_END
                             End If
+                        Else
+                            GoTo LOT_CHK_END
                         End If
 
                         Dim strDateTmp As String = PO_newRow("DEN_YMD").ToString().Trim
@@ -481,7 +483,7 @@ LOT_CHK_END:
                                         AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString())
                                     End If
                                     AddToImpErrLst(m_ImpDataErrLst, CInt(tbl.Rows(i)("RowIdxInTxtFile")), CStr(PO_sLineArray(CInt(tbl.Rows(i)("RowIdxInTxtFile")) - 1).ToString()))
-                                    GoTo CONTINUE_DO
+                                    If i = tbl.Rows.Count - 1 OrElse tbl.Rows(i + 1)("IMP_KEY").ToString() <> strImpKeyLast Then GoTo CONTINUE_DO
                                 End If
                             Next
                             If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
