@@ -38,7 +38,7 @@ Partial Module OrderImportModule
                 Exit Try
             End If
 
-            If PO_sLineArray.Length < startIdx Then
+            If PO_sLineArray.Length <= startIdx Then
                 PO_ErrMsg = "テキストファイル内に取込可能なデータがありません。"
                 Exit Try
             End If
