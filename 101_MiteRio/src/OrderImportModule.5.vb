@@ -113,8 +113,7 @@ Partial Module OrderImportModule
                         'LOTNoの指定は伝区410,420,430のみ可能
                         AddToImpErrLst(PO_ImpErrLst, PI_Row + 1, "LOTNoの指定は伝区が受注のみ可能です。値引などでLOTNoを指定することはできません")
                         PO_blnErrFlg = True
-                    ElseIf (PO_newRow.Item("DENKU_CD").ToString.Trim <> "410" AndAlso PO_newRow.Item("DENKU_CD").ToString.Trim <> "420" AndAlso PO_newRow.Item("DENKU_CD").ToString.Trim <> "430") OrElse
-                           PO_newRow.Item("LOT_NO").ToString.Trim <> "" Then        '伝区410,420,430以外の場合でも、LOTNoが指定されている場合は、LOT連番を求める
+                    ElseIf PO_newRow.Item("LOT_NO").ToString.Trim <> "" Then        'LOTNoが指定されている場合は、LOT連番を求める
                         strTBD_YMD = PO_newRow.Item("DEN_YMD").ToString.Trim
                         strSOUKO_CD = PO_newRow.Item("SOUKO_CD").ToString.Trim
                         strHIN_CD = PO_newRow.Item("HIN_CD").ToString.Trim
@@ -394,9 +393,9 @@ Partial Module OrderImportModule
                             Exit Try
                         End If
                         If l_blnAddAllErr Then
-                            ' The GoTo leaves after the first row with this key, so one row of the
-                            ' slip is recorded. Because wkImp_Key already holds this key, the
-                            ' slip's remaining rows do not re-enter.
+                            ' Every row with this key is recorded before the GoTo. Because
+                            ' wkImp_Key already holds this key, the slip's remaining rows do not
+                            ' re-enter.
                             For RowErr As Integer = 0 To wkImportData.Rows.Count - 1
                                 If wkImportData.Rows(RowErr).Item("IMP_KEY").ToString = wkImp_Key Then
                                     If PI_IsIncludeHeader AndAlso
@@ -409,9 +408,9 @@ Partial Module OrderImportModule
                                            CInt(wkImportData.Rows(RowErr).Item("RowIdxInTxtFile")),
                                            PO_sLineArray(CInt(wkImportData.Rows(RowErr).Item("RowIdxInTxtFile")) - 1).ToString)
 
-                                    GoTo PROC_CONTINUE
                                 End If
                             Next
+                            GoTo PROC_CONTINUE
                             If m_ImpDataErrLst.Count <> 0 AndAlso
                             m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                                 GoTo PROC_CONTINUE
