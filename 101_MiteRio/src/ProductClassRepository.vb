@@ -884,10 +884,11 @@ Public Class ProductClassRepository
             ds = New DataSet
             Ret = Session.ExecuteAdapter(strSQL, ds, "")
             ' A result of 0 means at least one product row for this company holds the code. The
-            ' code is then in use, and the function returns -255 with a message.
+            ' code is then in use, and the function returns 15 with a message.
             If Ret = 0 Then
                 'データがみつかった
                 PO_ErrMsg = "この商品分類は" & strMsgTable & "で使用されているため削除できません(商品分類区分[" & PI_DelKbn & "]、商品分類コード[" & PI_DelCd & "])"
+                FncDeleteCheck = 15
 
                 Exit Try
             ElseIf Ret <> Com01Def.Com01Err.Inv Then
