@@ -538,7 +538,9 @@ Module BalanceRollover
             dsData = New DataSet
             Select Case gcnnMain.ExecuteAdapter(strSQL.ToString(), dsData, "")
                 Case Com01Def.Com01Err.Ok
-                    PO_UrikKin = dsData.Tables(0).Rows(0).Item("URZN_KIN")
+                    If Not IsDBNull(dsData.Tables(0).Rows(0).Item("URZN_KIN")) Then
+                        PO_UrikKin = dsData.Tables(0).Rows(0).Item("URZN_KIN")
+                    End If
                     GetUriZan = 0
                 ' Inv is taken as success, with the balance left at the zero set above.
                 Case Com01Def.Com01Err.Inv
@@ -653,8 +655,12 @@ Module BalanceRollover
             dsData = New DataSet
             Select Case gcnnMain.ExecuteAdapter(strSQL.ToString(), dsData, "")
                 Case Com01Def.Com01Err.Ok
-                    PO_KaikKin = dsData.Tables(0).Rows(0).Item("KAIK_KIN")
-                    PO_MihaKin = dsData.Tables(0).Rows(0).Item("MIHA_KIN")
+                    If Not IsDBNull(dsData.Tables(0).Rows(0).Item("KAIK_KIN")) Then
+                        PO_KaikKin = dsData.Tables(0).Rows(0).Item("KAIK_KIN")
+                    End If
+                    If Not IsDBNull(dsData.Tables(0).Rows(0).Item("MIHA_KIN")) Then
+                        PO_MihaKin = dsData.Tables(0).Rows(0).Item("MIHA_KIN")
+                    End If
                     GetSirZan_KaikakeMiharai = 0
                 Case Com01Def.Com01Err.Inv
                     GetSirZan_KaikakeMiharai = 0
@@ -1072,7 +1078,7 @@ Module BalanceRollover
             strSQL.AppendLine("MAX(R22.SIH_SIMYMD) AS MAX_SIH_SIMYMD ")
             strSQL.AppendLine("FROM R22_SIHA AS R22  ")
             strSQL.AppendLine("LEFT JOIN M42_SIRSK AS M42 ON ")
-            strSQL.AppendLine("M42.SIRSK_CD = R22.SIHSK_CD AND  ")
+            strSQL.AppendLine("M42.SIRSK_CD = R22.SIRSK_CD AND  ")
             strSQL.AppendLine("M42.KAISYA_CD = R22.KAISYA_CD ")
             strSQL.AppendLine("WHERE  ")
             strSQL.AppendLine("R22.SIH_SIMYMD <= '" & EscapeSql(Com06_DDto99(m_DelSetlYmd)) & "' AND  ")
