@@ -92,6 +92,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("HGEN_JUR_TNK_NUKI, ")
             SQL.AppendLine("HSIR_TNK_NUKI, ")
             SQL.AppendLine("HSIR_JUR_TNK_NUKI, ")
+            SQL.AppendLine("ZAIKO_JUR_TNK_NUKI, ")
             SQL.AppendLine("TRK_YMD, ")
             SQL.AppendLine("MNT_YMD, ")
             SQL.AppendLine("INPMAN, ")
@@ -116,6 +117,7 @@ Module InventoryBalanceModule
             SQL.AppendLine("M52.HGEN_JUR_TNK_NUKI, ")
             SQL.AppendLine("M52.HSIR_TNK_NUKI, ")
             SQL.AppendLine("M52.HSIR_JUR_TNK_NUKI, ")
+            SQL.AppendLine("M52.ZAIKO_JUR_TNK_NUKI, ")
             SQL.AppendLine("GETDATE(), ")
             SQL.AppendLine("GETDATE(), ")
             SQL.AppendLine("'" & gstrInpMan & "', ")
@@ -148,7 +150,8 @@ Module InventoryBalanceModule
             SQL.AppendLine("M52.HGEN_TNK_NUKI, ")
             SQL.AppendLine("M52.HGEN_JUR_TNK_NUKI, ")
             SQL.AppendLine("M52.HSIR_TNK_NUKI, ")
-            SQL.AppendLine("M52.HSIR_JUR_TNK_NUKI ")
+            SQL.AppendLine("M52.HSIR_JUR_TNK_NUKI, ")
+            SQL.AppendLine("M52.ZAIKO_JUR_TNK_NUKI ")
 
             If gcnnMain.RunSql(SQL.ToString, 0) <> 0 Then
                 PO_ErrMsg = "在庫ワークの作成に失敗しました"
@@ -367,9 +370,9 @@ Module InventoryBalanceModule
             SQL.AppendLine(" LSR_JUR_TANKA = ")
 
             If gunyCALC_LAST_SIR_TNK = FKDef.genmCalcLastSirTnk.CalcTnk Then
-                ' When JUR is 0, this falls back to HAIFU_TANKA, the same column as the SUR
-                ' branch.
-                SQL.AppendLine(" (CASE WHEN SB.JUR = 0 THEN SB.HAIFU_TANKA ELSE ")
+                ' When JUR is 0, this falls back to JUR_HAIFU_TANKA, the JUR-based stored
+                ' price.
+                SQL.AppendLine(" (CASE WHEN SB.JUR = 0 THEN SB.JUR_HAIFU_TANKA ELSE ")
                 SQL.AppendLine(" ISNULL((SB.ZEIOFF + SB.HAIFU_KIN) / NULLIF(SB.JUR,0) ,0) ")
                 SQL.AppendLine(" END)  ")
             Else
