@@ -177,18 +177,18 @@ Partial Public Class AccountDetailForm
     End Sub
 
     '---------------------------------------------------------------------
-    '　機能：第一パラメータ以外のコンテナー配下の
+    '　機能：各パラメータのコンテナー配下の
     '        入力と名の付くコントロールのModifiedプロパティーを
     '     　 Falseにします。
     '
-    '　備考：第二パラメータ以降にコントロールを渡した場合
-    '        別のコンテナの配下のコントロールのModifiedプロパティーを
-    '        初期化する事が出来ない。
+    '　備考：第二パラメータ以降にコントロールを渡した場合も
+    '        それぞれのコンテナの配下のコントロールのModifiedプロパティーを
+    '        初期化します。
     '---------------------------------------------------------------------
     Private Sub InitChildCtrlModified(ByVal ParamArray PI_Container() As System.Windows.Forms.Control)
 
         For I_ As Integer = 0 To PI_Container.Length - 1
-            For Each ctrlChild As System.Windows.Forms.Control In PI_Container(0).Controls
+            For Each ctrlChild As System.Windows.Forms.Control In PI_Container(I_).Controls
                 Select Case TypeName(ctrlChild)
                     Case "Ctl_GcColorText"
                         CType(ctrlChild, Ctl_GcColorText).Modified = False
