@@ -169,7 +169,7 @@ Partial Public Class FRM_D01_001
                                 ' leaves them for the previous cell at once.
                                 If Not (.Name = "cboEditor_Bikou") Then
                                 Else
-                                    If Not (.ReadOnly OrElse ((.SelectionStart = .Text.Length) And (.SelectionLength = 0))) Then
+                                    If Not (.ReadOnly OrElse ((.SelectionStart = 0) And (.SelectionLength = 0))) Then
                                         Exit Try
                                     End If
                                 End If
