@@ -340,7 +340,7 @@ SETMODE:
             HensuuClear_On_DataInput()
 
             '伝票番号の採番
-            intRetCode = FK01.FK01_GetSaiban(False, "C", m_MitOld.DEN_YMD,
+            intRetCode = FK01.FK01_GetSaiban(False, "C", g_CopySetting.New_DEN_YMD,
                                              m_Saiban.SAIBANHOU, m_Saiban.DATA_NO, m_Saiban.DEN_NO,
                                              strErrConst, m_Saiban.MIN_NO, m_Saiban.MAX_NO)
             If intRetCode <> 0 Then
