@@ -371,7 +371,7 @@ Partial Public Class FRM_D01_001
                             End With
 
                             'レートで円換算
-                            If txtRate.Value = 0 Then
+                            If txtRate.Value.GetValueOrDefault() = 0 Then
                                 URI_TNK = 0
                             Else
                                 ' Example: 12.5 at rate 150 gives 1875. It is rounded to
