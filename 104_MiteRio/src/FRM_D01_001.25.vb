@@ -119,8 +119,8 @@ Partial Public Class FRM_D01_001
                     decGaiTanka = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
-                ' A zero rate gives a zero yen price instead of converting.
-                If txtRate.Value = 0 Then
+                ' A zero or missing rate gives a zero yen price instead of converting.
+                If txtRate.Value.GetValueOrDefault() = 0 Then
                     decTanka = 0
                 Else
                     ' Yen price is the foreign price times the rate, rounded to the displayed
@@ -259,7 +259,7 @@ Partial Public Class FRM_D01_001
                     decGaiKin = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Dan, .Retu)
                 End With
 
-                If txtRate.Value = 0 Then
+                If txtRate.Value.GetValueOrDefault() = 0 Then
                     decKin = 0
                 Else
                     ' The yen amount is rounded to whole yen (0 decimals), unlike the unit price;
