@@ -575,10 +575,11 @@ Partial Public Class FRM_D01_001
 
             ' Waiting blocks only the worker thread. IsKickOk is True while the program runs, and
             ' both flags are cleared after it exits.
-            Dim _cProc As System.Diagnostics.Process = Process.Start(m_BgKick_WithWait.ExeFullPath, strArgument)
+            Using _cProc As System.Diagnostics.Process = Process.Start(m_BgKick_WithWait.ExeFullPath, strArgument)
 
-            m_BgKick_WithWait.IsKickOk = True
-            _cProc.WaitForExit()
+                m_BgKick_WithWait.IsKickOk = True
+                _cProc.WaitForExit()
+            End Using
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
 
