@@ -225,10 +225,14 @@ Partial Public Class FRM_D01_001
         Dim nHandle As IntPtr
 
         Try
+            If bgwKick_NoWait.IsBusy Then
+                strMsg = "現在、別の処理を実行中です。しばらくしてから再度実行して下さい。"
+                Exit Sub
+            End If
             With m_BgKick_NoWait
                 ' Master launches and instant printing share this structure and the one worker.
-                ' RunWorkerAsync throws while the worker is still busy, and by then Initialize has
-                ' already overwritten the running task's info.
+                ' A launch is refused above while the worker is still busy, so the running task's
+                ' info is not overwritten.
                 .Initialize()
                 .TaskType = bgKickType.Mst_NoWait
                 .TargetPgId = PI_MstPgId
@@ -277,7 +281,8 @@ Partial Public Class FRM_D01_001
                 blnPgStart = True
 
                 '起動
-                If System.Diagnostics.Process.Start(strExePath, strConLine) Is Nothing Then
+                Dim objProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(strExePath, strConLine)
+                If objProc Is Nothing Then
                     '起動失敗・・・戻す
                     strMsg = "" _
                         & "『" & PI_MstPgName & "』" _
@@ -285,6 +290,7 @@ Partial Public Class FRM_D01_001
 
                     Exit Sub
                 End If
+                objProc.Dispose()
                 blnPgStart2 = True
 
                 ' Once the worker is running, re-enabling and error display belong to
@@ -387,7 +393,8 @@ Partial Public Class FRM_D01_001
                 blnPgStart = True
 
                 '起動
-                If System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine) Is Nothing Then
+                Dim objProc As System.Diagnostics.Process = System.Diagnostics.Process.Start(m_BgKick_NoWait.ExeFullPath, m_BgKick_NoWait.ExeCmdLine)
+                If objProc Is Nothing Then
                     '起動失敗・・・戻す
                     strMsg = "" _
                         & "『" & m_BgKick_NoWait.TargetPgNm & "』" _
@@ -396,6 +403,7 @@ Partial Public Class FRM_D01_001
                     Exit Sub
                 End If
 
+                objProc.Dispose()
                 blnPgStart2 = True
 
                 '2023.06.02
