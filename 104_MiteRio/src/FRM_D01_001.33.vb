@@ -578,6 +578,7 @@ Partial Public Class FRM_D01_001
                 ' Inv (no such quotation) is the one failure code that shows no message here.
                 If ret <> Com01Def.Com01Err.Inv Then
                     MessageBox.Show(wkMSG, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    wkMSG = ""
                 End If
             End If
             'MdNo別から移動していれば変更フラグはクリア
