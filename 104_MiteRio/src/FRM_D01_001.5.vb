@@ -610,7 +610,7 @@ Partial Public Class FRM_D01_001
                     ' usual.
                     If Me.txtZeiSum.SideButtons(0).Visible Then
                         e.Handled = True
-                        Dim frm As New FRM_D01_010(m_Target.TAX_PROC_FL)
+                        Using frm As New FRM_D01_010(m_Target.TAX_PROC_FL)
                         ' When the dialog is cancelled the tax total and the update button stay as
                         ' they were. Exit Sub still runs the Finally block, but strErrMsg is empty
                         ' there, so no message appears.
@@ -634,6 +634,7 @@ Partial Public Class FRM_D01_001
                         ' just before.
                         txtZeiSum_Validating(Nothing, Nothing)
                         ChangeKosinBtnStateToCanUse()
+                        End Using
                     End If
             End Select
         Catch ex As System.Exception
@@ -677,7 +678,7 @@ Partial Public Class FRM_D01_001
             ' shown. Focus stays in the box only when a real event supplied e.
             strErrMsg = "入力した外税計が大きすぎます。"
             txtZeiSum.Value = 0
-            SetNumericLabelText(lblGokeiKin, m_BdTotal.KIN - m_BdTotal.KIN_Neb + txtZeiSum.Value.Value)
+            SetNumericLabelText(lblGokeiKin, m_BdTotal.KIN + m_BdTotal.KIN_Neb + txtZeiSum.Value.Value)
             If e IsNot Nothing Then
                 e.Cancel = True
             End If
