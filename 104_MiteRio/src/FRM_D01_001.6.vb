@@ -38,8 +38,10 @@ Partial Public Class FRM_D01_001
                     RefreshTotal(-1)
 
                     Dim frmD01_006 As New FRM_D01_006(Me.m_Target.TAX_PROC_FL)
+                    Dim dlgRet As Windows.Forms.DialogResult = frmD01_006.ShowDialog(Me)
+                    frmD01_006.Dispose()
                     ' Any result other than OK leaves the current discount and totals as they are.
-                    If frmD01_006.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+                    If dlgRet <> Windows.Forms.DialogResult.OK Then
                         Exit Sub
                     End If
 
@@ -661,9 +663,9 @@ Partial Public Class FRM_D01_001
                                         End If
 
                                         With gusrFK02_Tekiyou
-                                            EditorUpdateFromCell()
-
                                             SpdComm.SetCellValue_String(Me.spd1_Main, row + m_SpdInfo.Fld(5).Dan, m_SpdInfo.Fld(5).Retu, (gusrFK02_Tekiyou.TEKI_NM1 & gusrFK02_Tekiyou.TEKI_NM2), True)
+
+                                            EditorUpdateFromCell()
 
                                         End With
                                     End If
@@ -725,7 +727,7 @@ Partial Public Class FRM_D01_001
                                 Case 21 '品名（商品名反映）
 
                                     e.Handled = True
-                                    With m_SpdInfo.Fld(C_HD_PANEL_HEIGHT)
+                                    With m_SpdInfo.Fld(21)
                                         srcNM = SpdComm.GetCellValue_String(Me.spd1_Main, row - m_SpdInfo.DanSuu + .Dan, .Retu)
                                     End With
                                     Me.txtEditorStr_Nm.Text = srcNM
