@@ -299,6 +299,7 @@ ExitTokskPara1:
                 GoTo ExitTantoPara
             End With
         End If
+        GoTo ExitTantoPara
 
 SetTantoNextPara:
         e.Handled = True
