@@ -248,6 +248,7 @@ Partial Public Class FRM_D01_001
                     If TmpSVal_Str2 <> "" _
                     AndAlso TmpGenkaHou <> 0 Then
 
+                        TmpGenTnk = 0
                         If TmpGenkaHou = FKDef.genmGenkaHou.LastSir _
                         OrElse TmpGenkaHou = 12 _
                         OrElse TmpGenkaHou = 13 _
