@@ -792,6 +792,8 @@ Partial Public Class FRM_D06_001
             If m_curEditor Is txtEditorStr_Cd OrElse _
                 m_curEditor Is txtEditorStr_Nm Then
 
+                DirectCast(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
+
 
                 ' Only the first side button is checked; an editor with no side buttons is
                 ' skipped.
