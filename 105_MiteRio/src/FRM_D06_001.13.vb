@@ -94,8 +94,10 @@ Partial Public Class FRM_D06_001
                         If .DropDownStyle = ComboBoxStyle.DropDownList Then
                             Dim intSeq As Integer 'ver1.17 Seqはあるかないかだけチェックすればよいため
                             intSeq = .SelectedIndex
-                            W_CelEditor_String = CStr(.SelectedItem.Tag)
-                            W_SelectedText = .SelectedItem.Text
+                            If intSeq >= 0 Then
+                                W_CelEditor_String = CStr(.SelectedItem.Tag)
+                                W_SelectedText = .SelectedItem.Text
+                            End If
                         Else
                             W_CelEditor_Text = Trim(.Text)
                         End If
