@@ -115,8 +115,8 @@ Partial Public Class FRM_D06_001
                             ' On this path, any price returned replaces the foreign price when it
                             ' differs, whatever table it came from. The yen path applies only
                             ' SurTnk prices.
-                            FK08.GetUriTnk_Gai(m_FK08UriTnkArg, WW_GENKA_HOU_Hin, WW_TNK_KBN_HIN, m_Target.TUKA_CD, m_Target.GAI_TANKA_KETA, WW_GENKA_TANKA_Hin, 0, WW_URI_TANKA_Hin, WW_Uri_Tnk, WW_SOURCE_TABLE, FKDef.genmKakerituYouhi.Need)
-                            If WW_Uri_Tnk <> WW_GAI_KIN_Hin Then
+                            If FK08.GetUriTnk_Gai(m_FK08UriTnkArg, WW_GENKA_HOU_Hin, WW_TNK_KBN_HIN, m_Target.TUKA_CD, m_Target.GAI_TANKA_KETA, WW_GENKA_TANKA_Hin, 0, WW_URI_TANKA_Hin, WW_Uri_Tnk, WW_SOURCE_TABLE, FKDef.genmKakerituYouhi.Need) = 0 _
+                               AndAlso WW_SOURCE_TABLE <> FK08.FK08GetUriTnk_SorceTable.None AndAlso WW_Uri_Tnk <> WW_GAI_KIN_Hin Then
                                 WW_GAI_KIN_Hin = WW_Uri_Tnk
 
                                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WW_GAI_KIN_Hin)
@@ -417,8 +417,10 @@ Partial Public Class FRM_D06_001
                     Next
 
                     ' On the lot path, only "K" takes LOT_GENTANKA_JYU. Every other code takes
-                    ' LOT_GENTANKA.
-                    If WW_TNK_KBN_Hin = "K" Then
+                    ' LOT_GENTANKA. A lot no longer in the list keeps the lot cost in the grid.
+                    If WW_Idx_Lot = -1 Then
+                        WW_LOT_GENKA = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GenTnk_Lot).Dan, m_SpdInfo.Fld(fldId.GenTnk_Lot).Retu)
+                    ElseIf WW_TNK_KBN_Hin = "K" Then
                         WW_LOT_GENKA = WW_LotArg.LotLst(WW_Idx_Lot).LOT_GENTANKA_JYU
                     Else
                         WW_LOT_GENKA = WW_LotArg.LotLst(WW_Idx_Lot).LOT_GENTANKA
