@@ -457,14 +457,15 @@ Partial Public Class FRM_D06_001
                 WRData.TorihikiskCd = m_JyuNew.TOKSK_CD
                 WRData.TorihikiskNm1 = m_Toksk.NM1
                 WRData.TorihikiskNm2 = m_Toksk.NM2
-                WRData.FilePath = lblFilePath.Text.Trim()
+                WRData.FilePath = CStr(Me.Invoke(New Func(Of String)(Function() lblFilePath.Text.Trim())))
                 WRData.PgId = m_PgTableInfo.PG_ID
                 WRData.PgNm = m_PgTableInfo.PG_NM
                 WRData.Inpman = FK01.gstrInpMan
+                Dim bDenchoUpload As Boolean = CBool(Me.Invoke(New Func(Of Boolean)(Function() chkDenchoUpload.Checked)))
 
                 Select Case m_BgKousin.TaskType
                     Case bgKousinType.DataInsert
-                        If chkDenchoUpload.Checked = True Then
+                        If bDenchoUpload = True Then
                             With m_JyuNew
                                 ' The total covers only lines that stay on the order: not marked
                                 ' Del and not DelChk. Example: lines of 1000+100 and 500+50 with
@@ -483,13 +484,13 @@ Partial Public Class FRM_D06_001
                         ' Withdrawal is checked first, so clearing the file withdraws the document
                         ' even if the box is still checked. With neither condition met and the box
                         ' off, nothing is sent.
-                        If (m_WRFileChangeFl = True AndAlso chkDenchoUpload.Checked = False) _
+                        If (m_WRFileChangeFl = True AndAlso bDenchoUpload = False) _
                             OrElse m_WRFileClearFl = True Then
                             'ファイルパスも変わっていて、チェックボックスはオフの場合
                             'ファイルパスは変わっていないがファイルは削除した場合
                             SubWRUpdateDencho(WRData, False, rtn)
 
-                        ElseIf chkDenchoUpload.Checked = True Then
+                        ElseIf bDenchoUpload = True Then
                             With m_JyuNew
                                 For ii As Integer = 0 To .Bd.Count - 1
                                     If .Bd(ii).KousinSiji <> CLS_D06_Jyu.enmKouSiji.Del AndAlso .Bd(ii).DelChk = False Then
@@ -508,14 +509,16 @@ Partial Public Class FRM_D06_001
                 End Select
 
                 ' rtn stays 0 when no call was made; only 1, 2 and 3 produce a message.
-                Select Case rtn
-                    Case 1
-                        MessageBox.Show("電子帳簿をアップロードしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Case 2
-                        MessageBox.Show("公開済みの電子帳簿を無効にしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Case 3
-                        MessageBox.Show("電子帳簿を削除しました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                End Select
+                Me.Invoke(New Action(Sub()
+                                         Select Case rtn
+                                             Case 1
+                                                 MessageBox.Show(Me, "電子帳簿をアップロードしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                             Case 2
+                                                 MessageBox.Show(Me, "公開済みの電子帳簿を無効にしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                             Case 3
+                                                 MessageBox.Show(Me, "電子帳簿を削除しました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                         End Select
+                                     End Sub))
             End If
         End If
 
@@ -885,14 +888,14 @@ Partial Public Class FRM_D06_001
             End With
 
             ' 画面起動
-            Dim cmdKick As Process
-            cmdKick = Process.Start(Me.m_BgKick_WithWait.ExeFullPath, strCmdLine)
-            Me.m_BgKick_WithWait.IsKickOk = True
+            Using cmdKick As Process = Process.Start(Me.m_BgKick_WithWait.ExeFullPath, strCmdLine)
+                Me.m_BgKick_WithWait.IsKickOk = True
 
-            ' キックアウト後画面が閉じる迄待つ
-            '発注側の応答が帰るまでWaitする
+                ' キックアウト後画面が閉じる迄待つ
+                '発注側の応答が帰るまでWaitする
 
-            cmdKick.WaitForExit()
+                cmdKick.WaitForExit()
+            End Using
             Me.m_BgKick_WithWait.IsKickOk = False
             Me.m_BgKick_WithWait.IsEntryOk = False
 
