@@ -552,6 +552,7 @@ Partial Public Class FRM_D06_001
                                         C_GAMEN_NAME,
                                         MessageBoxButtons.OK,
                                         MessageBoxIcon.Warning)
+                        strErrMsg = ""
                     End If
             End Select
 
