@@ -43,9 +43,10 @@ Partial Public Class FRM_D06_001
                             m_Target.GENKAKE_FL = m_Toksk.GENKAKE_FL
                             m_Target.TAX_PROC_FL = m_Toksk.TAX_PROC_FL
 
-                            ' This path calls SubModeAdd_2 in any mode. The Return path calls it
-                            ' only in Add_1.
-                            SubModeAdd_2()
+                            ' Like the Return path, this path calls SubModeAdd_2 only in Add_1.
+                            If m_Mode = MyMode.Add_1 Then
+                                SubModeAdd_2()
+                            End If
                         End With
                     End If
                 End If
