@@ -249,6 +249,8 @@ Partial Public Class FRM_D06_001
                         Call txtZeiSum_Validating(Nothing, Nothing)
                         Call ChangeKosinBtnStateToCanUse()
                     End If
+                    frmD06_005.Dispose()
+                    frmD06_005 = Nothing
             End Select
 
         Catch ex As Exception
@@ -287,7 +289,7 @@ Partial Public Class FRM_D06_001
             ' The tax is zeroed before the label is rebuilt, so the label never uses the value
             ' that overflowed.
             txtZeiSum.Value = 0
-            SetNumericLabelText(lblGokeiKin, m_BdTotal.KIN - m_BdTotal.KIN_Neb + txtZeiSum.Value.Value)
+            SetNumericLabelText(lblGokeiKin, m_BdTotal.KIN + m_BdTotal.KIN_Neb + txtZeiSum.Value.Value)
 
             ' e is Nothing when this runs from the key handlers. Cancel keeps focus in the field
             ' only on a real Validating event.
@@ -340,6 +342,8 @@ Partial Public Class FRM_D06_001
                             Call txtZeiSum_Validating(Nothing, Nothing)
                             Call ChangeKosinBtnStateToCanUse()
                         End If
+                        frmD06_006.Dispose()
+                        frmD06_006 = Nothing
 
                     End With
 
