@@ -260,6 +260,7 @@ Partial Class FRM_D06_001
                                     txtEditorStr_Cd.Modified = False
                                 End If
                             Else
+                                e.Handled = True
 
                                 '倉庫検索
                                 '担当者に紐付く事業所コードを設定する
@@ -342,14 +343,16 @@ Partial Class FRM_D06_001
                             ' The key is consumed, so Back and Delete clear the whole lot code and
                             ' its stored lot data instead of one character.
                             e.Handled = True
-                            m_MeisaiInput_LotNo.Initialize()
-                            With txtEditorStr_Cd
-                                .Text = ""
-                                .Modified = True
-                            End With
-                            'セル編集後にセルに編集内容を設定しスプレッド(Sheet)を更新する
-                            CellUpdateFromEditor(Nothing)
-                            txtEditorStr_Cd.Modified = False
+                            If bEditebleFlg Then
+                                m_MeisaiInput_LotNo.Initialize()
+                                With txtEditorStr_Cd
+                                    .Text = ""
+                                    .Modified = True
+                                End With
+                                'セル編集後にセルに編集内容を設定しスプレッド(Sheet)を更新する
+                                CellUpdateFromEditor(Nothing)
+                                txtEditorStr_Cd.Modified = False
+                            End If
                     End Select
 
                 Case Keys.Enter
