@@ -348,6 +348,8 @@ Partial Public Class FRM_D11_001
                 If CType(m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 AndAlso
                    CType(m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> ButtonVisibility.NotShown Then
                     CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                Else
+                    CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                 End If
             End If
             If m_curEditor IsNot Nothing Then
