@@ -59,7 +59,13 @@ Partial Public Class FRM_D11_001
                 For WW_Row = 0 To ((WW_RowMax - .DanSuu) + 1) Step .DanSuu
 
                     WW_IsRowDel = GetCellValue_Boolean(spd1_Main, WW_Row + .Fld(0).Dan, .Fld(0).Retu)
-                    WW_ZeiIrisuChanged = GetCellValue_Integer(spd1_Main, WW_Row + .Fld(35).Dan, .Fld(35).Retu)
+                    ' A new tax base date re-reads the rate (Fld(42)) of the line's tax class (Fld(41));
+                    ' a changed rate marks the line for recalculation.
+                    WW_IsZeiIrisuChg = False
+                    If PI_TaxKjnYmd <> "" Then
+                        WW_ZeiIrisuChanged = MDL_FK14.FK14_GetZeirit(m_KazeiAll, GetCellValue_String(spd1_Main, WW_Row + .Fld(41).Dan, .Fld(41).Retu), PI_TaxKjnYmd)
+                        SetCellValue_Integer(spd1_Main, WW_Row + .Fld(42).Dan, .Fld(42).Retu, WW_ZeiIrisuChanged, WW_IsZeiIrisuChg)
+                    End If
                     WW_DenpyouNo = GetCellValue_Integer(spd1_Main, WW_Row + .Fld(37).Dan, .Fld(37).Retu)
                     WW_Denpyou = GetCellValue_String(spd1_Main, WW_Row + .Fld(39).Dan, .Fld(39).Retu)
                     WW_DenpyouIdx = FK07.FK07_GetDenkuIdx(m_Denku, WW_Denpyou)
