@@ -479,9 +479,10 @@ Partial Public Class FRM_D11_001
             Next
 
             ' Silent mode returns the first remaining lot, in list order, with positive available
-            ' stock for the mode in use. When the list is empty the loop does not run, r_Rtn stays
-            ' 0 and the method returns 0 with PO_SelLot still initialized.
+            ' stock for the mode in use. When the list is empty the loop does not run and the
+            ' method returns 100 with PO_SelLot still initialized.
             If PI_ShowDisp = False Then
+                If r_Arg.LotLst.Count = 0 Then r_Rtn = 100
 
                 For r_CntRow As Integer = 0 To r_Arg.LotLst.Count - 1
                     If FK01.gunyTANA_SUR_KBN <> FKDef.genmTanaSurKbn.Jur AndAlso r_Arg.LotLst(r_CntRow).YukoSur > 0 OrElse _
