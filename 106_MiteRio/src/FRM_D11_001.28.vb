@@ -308,7 +308,7 @@ Partial Public Class FRM_D11_001
                                                 m_Toksk.KNG_HSU_FL, _
                                                 decTmpSur)
                         End If
-                        decGaiKin = COM07_RoundDecimal(decShiireKin * decTmpJur, _
+                        decGaiKin = COM07_RoundDecimal((PI_MeiJLineNoInput.SUR - PI_MeiJLineNoInput.SyukkaSur_Other) * decTmpJur, _
                                                             0, CType(m_Toksk.KNG_HSU_FL, Com07_RoundKbn), True)
                     End If
                     With .Fld(21)
