@@ -227,7 +227,7 @@ Partial Public Class FRM_D11_001
                                         SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu, WL_GAI_SHIIRE_TANKA, False)
 
                                         '円建ての場合は「売上金額」も再計算（売買単価≠売上単価となるため）
-                                        If txtRate.Value = 0 Then
+                                        If txtRate.Value.GetValueOrDefault() = 0 Then
                                             WL_SHIIRE_TANKA = 0
                                         Else
                                             ' Yen unit price = foreign price × rate, rounded to
