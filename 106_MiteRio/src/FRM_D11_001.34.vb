@@ -96,7 +96,9 @@ Partial Public Class FRM_D11_001
                         Next
 
                         ' Here every flag other than "K" takes the standard lot cost.
-                        If lJurSir_Tanka_Flg = "K" Then
+                        If RenIdx < 0 Then
+                            lGenka = 0
+                        ElseIf lJurSir_Tanka_Flg = "K" Then
                             lGenka = L_LotZaikoArg.LotLst.Item(RenIdx).LOT_GENTANKA_JYU
                         Else
                             lGenka = L_LotZaikoArg.LotLst.Item(RenIdx).LOT_GENTANKA
@@ -370,7 +372,7 @@ Partial Public Class FRM_D11_001
                 lSOu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(23).Dan, .Fld(23).Retu)
                 Dim IRI_HASU As Integer = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(42).Dan, .Fld(42).Retu)
 
-                lZGen = SpdComm.GetCellValue_Integer(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
+                lZGen = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(32).Dan, .Fld(32).Retu)
 
                 lHGen = lSOu + lZGen
 
