@@ -773,6 +773,7 @@ ZAIKO_END:
                         Dim sYmd As String = ""
                         Dim typSeqsk As New FK20.typFK20Saiken
                         liRet = GetSaikenInfo(False, typSeqsk)
+                        sYmd = typSeqsk.YsnLimDay
                         Select Case (liRet)
                             ' No receivables data means there is nothing to check. Any result
                             ' other than Inv or Ok stops the check.
