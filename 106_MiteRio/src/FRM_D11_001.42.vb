@@ -465,6 +465,7 @@ Partial Public Class FRM_D11_001
 
             m_BgKick_WithWait.IsKickOk = True
             proc.WaitForExit()
+            proc.Dispose()
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
 
@@ -745,10 +746,12 @@ Partial Public Class FRM_D11_001
             End If
 
             ' Process.Start returns Nothing when no new process was started.
-            If Diagnostics.Process.Start(exeFullPath, exeCmdLine) Is Nothing Then
+            Dim kickProc As Diagnostics.Process = Diagnostics.Process.Start(exeFullPath, exeCmdLine)
+            If kickProc Is Nothing Then
                 ErrMsg = "『" & PI_MstPgName & "』の起動に失敗しました。"
                 Exit Sub
             Else
+                kickProc.Dispose()
                 bcllProcOk = True
             End If
             bgwKick_NoWait.RunWorkerAsync()
