@@ -96,7 +96,7 @@ Partial Public Class FRM_D11_001
         ' 印刷対象PG起動済みフラグをON
         blnIsRunning = True
 
-        FK01_WriteOpeLog("発行", "納品書, " & "売上No: " & txtDenNo.Text)
+        FK01_WriteOpeLog("発行", .TargetPgNm & ", " & "売上No: " & txtDenNo.Text)
 
         ' バックグラウンド処理開始
         bgwKick_NoWait.RunWorkerAsync()
@@ -480,11 +480,12 @@ Partial Public Class FRM_D11_001
             ' settings dialog opens.
             spd1.ActiveSheet.SetActiveCell(m_curRow, m_SpdInfo.Fld(0).Retu)
 
-            Dim fd11_011 As FRM_D11_011 = New FRM_D11_011()
-            ' Cancelling the dialog leaves display and functions unchanged.
-            If fd11_011.ShowDialog() <> Windows.Forms.DialogResult.OK Then
-              Exit Sub
-            End If
+            Using fd11_011 As FRM_D11_011 = New FRM_D11_011()
+              ' Cancelling the dialog leaves display and functions unchanged.
+              If fd11_011.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                Exit Sub
+              End If
+            End Using
             ChangeFromSettei_Hyoji()
             ' The header is shrunk only while it is visible and the screen is in add, delete or
             ' edit mode.
@@ -557,8 +558,6 @@ Partial Public Class FRM_D11_001
 
     PO_ErrMsg = ""
 
-    m_UriNew.SEQSK_CD = m_Toksk.SEQSK_CD.Trim()
-
     ' 請求先を取得
     nRtn = m_clsToksk.GetOneToksk(m_Toksk.SEQSK_CD.Trim(), PO_ErrMsg, MstDef.defFindSiyoKbn.All)
     ' 15 means the billing customer was not found, while other nonzero codes keep the message from
@@ -569,6 +568,8 @@ Partial Public Class FRM_D11_001
       End If
       Exit Function
     End If
+
+    m_UriNew.SEQSK_CD = m_Toksk.SEQSK_CD.Trim()
 
     m_Seqsk = m_clsToksk.myData
     m_Seqsk = m_clsToksk.OyaData
