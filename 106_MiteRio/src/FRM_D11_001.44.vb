@@ -581,6 +581,7 @@ Partial Public Class FRM_D11_001
                 ' failure shows strErrMsg.
                 If iRet <> Com01Def.Com01Err.Inv Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    strErrMsg = ""
                 End If
             End If
 
