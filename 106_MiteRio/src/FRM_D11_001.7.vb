@@ -246,8 +246,11 @@ Partial Public Class FRM_D11_001
 
                     ' The dialog edits g_TotalByZeirit. The shown tax total becomes the sum of
                     ' IKKATUZEI over all rates, e.g. 80 at one rate and 300 at another give 380.
-                    Dim obj As New FRM_D11_005(m_Target.TAX_PROC_FL)
-                    If obj.ShowDialog(Me) <> DialogResult.OK Then
+                    Dim dlgRes As DialogResult
+                    Using obj As New FRM_D11_005(m_Target.TAX_PROC_FL)
+                        dlgRes = obj.ShowDialog(Me)
+                    End Using
+                    If dlgRes <> DialogResult.OK Then
                         Exit Try
                     End If
 
@@ -322,8 +325,11 @@ Partial Public Class FRM_D11_001
 
                     RefreshTotal(-1)
 
-                    Dim obj As New FRM_D11_006(m_Target.TAX_PROC_FL)
-                    If obj.ShowDialog(Me) <> DialogResult.OK Then
+                    Dim dlgRes As DialogResult
+                    Using obj As New FRM_D11_006(m_Target.TAX_PROC_FL)
+                        dlgRes = obj.ShowDialog(Me)
+                    End Using
+                    If dlgRes <> DialogResult.OK Then
                         Exit Try
                     End If
 
