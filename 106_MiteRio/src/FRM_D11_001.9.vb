@@ -107,7 +107,7 @@ Partial Public Class FRM_D11_001
                                     ' a result of 120 with TANKA_FUGO = -1 becomes -120. The cell
                                     ' is rewritten only when this signed value differs from the
                                     ' editor.
-                                    If txtEditorNum.Value.Value <> curTanka Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanka Then
                                         txtEditorNum.Value = curTanka
                                         ' Modified is raised only for the duration of
                                         ' CellUpdateFromEditor and is cleared right after it.
@@ -143,7 +143,7 @@ Partial Public Class FRM_D11_001
                                     'カレント行にヒットした単価を設定する
                                     curTanka = Math.Abs(curTanka) * m_Denku(curDenkuIdx).TANKA_FUGO
 
-                                    If txtEditorNum.Value.Value <> curTanka Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanka Then
                                         txtEditorNum.Value = curTanka
                                         txtEditorNum.Modified = True
                                         CellUpdateFromEditor(Nothing)
