@@ -179,7 +179,7 @@ Partial Public Class FRM_D21_001
                             m_SpdInfo.Fld(17).IsSkip = True
                         Case "BIKOU" '備考
                             m_SpdInfo.Fld(20).IsSkip = True
-                            m_SpdInfo.Fld(C_HD_PANEL_HEIGHT).IsSkip = True
+                            m_SpdInfo.Fld(21).IsSkip = True
                         Case "CHECK_MK" 'チェックﾏｰｸ
                             m_SpdInfo.Fld(24).IsSkip = True
                         Case "MEI_JYU_NO" '明細用受注番号
