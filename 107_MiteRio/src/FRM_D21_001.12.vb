@@ -455,11 +455,6 @@ Partial Class FRM_D21_001
                             Else
                                 valSign = GrapeCity.Win.Editors.ValueSignControl.Both
                             End If
-                            If m_DenkuHtu(intDenkuIdx).TANKA_FUGO = -1 AndAlso decValue <= 0 Then
-                                valSign = GrapeCity.Win.Editors.ValueSignControl.Negative
-                            Else
-                                valSign = GrapeCity.Win.Editors.ValueSignControl.Both
-                            End If
                         Case 17, 19
                             ' Amount sign is quantity sign times unit price sign. For example,
                             ' SUR_FUGO = -1 and TANKA_FUGO = 1 give -1. A product of 0 falls back
