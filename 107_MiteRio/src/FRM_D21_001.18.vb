@@ -443,7 +443,7 @@ Partial Public Class FRM_D21_001
                     '単位重量
                     rsetTempHb.Hin_TANI_JUR = PI_JyuData.Bd(intSrcHbIdx).Hin_TANI_JUR
                     '品目_単位重量 
-                    rsetTempHb.Hin_TANI_JUR = PI_JyuData.Bd(intSrcHbIdx).Hin_HIRI_SUR
+                    rsetTempHb.Hin_HIRI_SUR = PI_JyuData.Bd(intSrcHbIdx).Hin_HIRI_SUR
                     '品目_在庫要否
                     rsetTempHb.Hin_ZAIKO_YOUHI = PI_JyuData.Bd(intSrcHbIdx).Hin_ZAIKO_YOUHI
                     '品種コード
