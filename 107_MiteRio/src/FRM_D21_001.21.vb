@@ -65,6 +65,10 @@ Partial Public Class FRM_D21_001
             '-----------------------------------------------------
             WW_ClsZaiko.CanSelect = PI_CanSelect
             WW_ClsZaiko.InitSel_SOUKO_CD = WW_INIT_SOUKO_CD
+            ' With no warehouse rows CalcAllZaiko returns 15 and leaves Meisai as Nothing.
+            If WW_ClsZaiko.Meisai Is Nothing Then
+                ReDim WW_ClsZaiko.Meisai(-1)
+            End If
 
             '*****************************
             ' 在庫数等が0のデータは表示しない
@@ -108,7 +112,7 @@ Partial Public Class FRM_D21_001
 
             ' When every row is all zeros, the first unfiltered row is still passed so the
             ' selection screen opens with at least one warehouse.
-            If WW_ZaikoSansyo.Meisai.Count = 0 Then
+            If WW_ZaikoSansyo.Meisai.Count = 0 AndAlso WW_ClsZaiko.Meisai.Count > 0 Then
                 ReDim WW_ZaikoSansyo.Meisai(0)
                 WW_ZaikoSansyo.Meisai(0) = WW_ClsZaiko.Meisai(0)
             Else
