@@ -225,9 +225,12 @@ Partial Public Class FRM_D21_001
                         End If
                     End If
 
-                    ' The delivery date is copied from the header, but the tax rate set above is
-                    ' not recomputed for it.
+                    ' The delivery date is copied from the header, and the tax rate set above is
+                    ' recomputed for it.
                     SpdComm.SetCellValue_Date(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(6).Dan, m_SpdInfo.Fld(6).Retu, Trim(Me.txtNoukiYmd.Text))
+                    If m_Target.TAX_PROC_FL <> FKDef.genmTaxProcFl.Nasi Then
+                        SpdInput_On_MeiNoukiYmd(PI_FirstRow, False)
+                    End If
                     ' JPY uses the domestic price. Any other currency looks up a foreign price
                     ' with the header's price digits and converts it to domestic.
                     If m_Target.TUKA_CD = "JPY" Then
