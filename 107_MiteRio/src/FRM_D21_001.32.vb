@@ -178,6 +178,7 @@ Partial Public Class FRM_D21_001
 
                     ' A line type with GENKAKE_FL = 0 is allowed under any header setting. A
                     ' nonzero value must match the header's value.
+                    If DenkuRetu >= 0 Then
                     Select Case Me.m_DenkuHtu(DenkuRetu).GENKAKE_FL
                         Case Is <> 0
                             If Me.m_DenkuHtu(DenkuRetu).GENKAKE_FL <> Me.m_Target.GENKAKE_FL Then
@@ -189,6 +190,7 @@ Partial Public Class FRM_D21_001
 
                             End If
                     End Select
+                    End If
 
                     '商品コードは必須
                     Select Case Trim(Me.m_HtuNew.Bd(i).DENKU_CD)
