@@ -744,7 +744,7 @@ GetRetrySiir:
         Try
             Dim CmdLine As String = m_BgKick_WithWait.ExeCmdLine
             ' This runs on the worker thread, so the form keeps responding while the program runs.
-            Dim proc As System.Diagnostics.Process =
+            Using proc As System.Diagnostics.Process =
                     System.Diagnostics.Process.Start(m_BgKick_WithWait.ExeFullPath, CmdLine)
             ' IsKickOk is True only between a successful start and the program's exit. IsEntryOk
             ' is cleared once the program exits.
@@ -754,6 +754,7 @@ GetRetrySiir:
             m_BgKick_WithWait.IsKickOk = False
 
             m_BgKick_WithWait.IsEntryOk = False
+            End Using
 
 
         Catch ex As Exception
