@@ -256,6 +256,10 @@ Partial Public Class FRM_D21_001
         Dim blnNoErr As Boolean = False
 
         Try
+            If Me.bgwKick_NoWait.IsBusy Then
+                strErrMsg = "前回の起動処理が完了していません。しばらくしてから再度実行して下さい。"
+                Exit Sub
+            End If
             With m_BgKick_NoWait
                 ' m_BgKick_NoWait and bgwKick_NoWait are shared with Sokuden_NoWait, and
                 ' Initialize resets the state the worker reads.
@@ -311,6 +315,7 @@ Partial Public Class FRM_D21_001
                 strErrMsg = "『" & PI_MstPgName & "』の起動に失敗しました。"
                 Exit Sub
             End If
+            objMstProc.Dispose()
             ' Once the process has started, the entry belongs to it and is not released on a later
             ' error.
             blnKickOk = True
@@ -379,6 +384,10 @@ Partial Public Class FRM_D21_001
         Dim blnNoErr As Boolean = False
 
         Try
+            If Me.bgwKick_NoWait.IsBusy Then
+                strErrMsg = "前回の起動処理が完了していません。しばらくしてから再度実行して下さい。"
+                Exit Sub
+            End If
             With m_BgKick_NoWait
                 .Initialize()
                 .TaskType = bgKickType.Sokuden
@@ -440,6 +449,7 @@ Partial Public Class FRM_D21_001
                 strErrMsg = "『" & m_BgKick_NoWait.TargetPgNm & "』の起動に失敗しました。"
                 Exit Sub
             End If
+            objPrintProc.Dispose()
             blnKickOk = True
 
             ' The log is written only after the print program has started.
