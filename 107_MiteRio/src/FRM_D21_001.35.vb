@@ -830,6 +830,7 @@ Partial Public Class FRM_D21_001
                 If intRtn <> Com01Def.Com01Err.Inv Then
                     MessageBox.Show(msgText, C_GAMEN_NAME,
                                     System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Exclamation)
+                    msgText = ""
                 End If
 
             End If
