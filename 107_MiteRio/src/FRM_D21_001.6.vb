@@ -480,9 +480,10 @@ Partial Public Class FRM_D21_001
 
                     e.Handled = True
 
-                    Dim wForm As New FRM_D21_005(m_Target.TAX_PROC_FL)
-                    ' Cancelling the dialog leaves the tax total unchanged.
-                    If wForm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+                    Using wForm As New FRM_D21_005(m_Target.TAX_PROC_FL)
+                        ' Cancelling the dialog leaves the tax total unchanged.
+                        If wForm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+                    End Using
 
                     ' The value is reset first, then the lump-sum tax of every tax-rate group is
                     ' added. For example, groups of 800 and 80 give 880.
