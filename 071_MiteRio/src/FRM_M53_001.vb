@@ -904,7 +904,7 @@ Handles btnF5.Enter, btnF6.Enter, btnF7.Enter, btnF8.Enter, btnF9.Enter, btnF10.
                         e.Handled = True
                         HideEditor()
                         targetRow = m_curRow
-                        targetCol = 11
+                        targetCol = enmCol.StKaznKinNuki
                         ShowEditor(targetRow, targetCol)
                     End If
             End Select
@@ -969,7 +969,9 @@ Handles btnF5.Enter, btnF6.Enter, btnF7.Enter, btnF8.Enter, btnF9.Enter, btnF10.
 
             ' Old rows are cleared before loading so they cannot be edited while the query runs.
             spdMaster.ActiveSheet.RowCount = 0
-            bgWorkerHyoji.RunWorkerAsync()
+            ' Kept so the save writes to the same warehouse the rows were read for.
+            m_soukoCd = txtSoukoCd.Text
+            bgWorkerHyoji.RunWorkerAsync(New String() {txtHinCdFrom.Text, txtHinCdTo.Text})
 
             FncShowItiran = 0
 
@@ -994,9 +996,8 @@ Handles btnF5.Enter, btnF6.Enter, btnF7.Enter, btnF8.Enter, btnF9.Enter, btnF10.
         Dim strMsg As String = ""
         Try
             e.Result = -255
-            ' Kept so the save writes to the same warehouse the rows were read for.
-            m_soukoCd = txtSoukoCd.Text
-            If m_clsHin.GetSoukoHin(txtHinCdFrom.Text, txtHinCdTo.Text, m_soukoCd, m_zanData, strMsg) < 0 Then
+            Dim strRange() As String = CType(e.Argument, String())
+            If m_clsHin.GetSoukoHin(strRange(0), strRange(1), m_soukoCd, m_zanData, strMsg) < 0 Then
                 Exit Try
             End If
             e.Result = 0
