@@ -647,6 +647,7 @@ Partial Public Class FRM_M21_001
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
 
                 For wRow = 0 To .RowCount - 2
@@ -705,6 +706,7 @@ Partial Public Class FRM_M21_001
                 Next
 
             End With
+            End Sub))
 
             '更新処理
             If TokskBnrWriteList(PI_Kbn, wTypList, wMsg) < 0 Then Exit Try
@@ -746,6 +748,7 @@ Partial Public Class FRM_M21_001
         Try
 
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             ' Nothing or an empty list returns 0 without opening a transaction.
             If PI_WriteData Is Nothing Then     '何も処理しない場合はOKを返す
@@ -776,19 +779,19 @@ Partial Public Class FRM_M21_001
                         Case MstDef.defKousin.Del
                             ' The log entry is written before the operation, so a failing
                             ' operation has already been logged when Exit Try runs.
-                            FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text &
+                            FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm &
                              ", コード：" & wTyp.CD)
                             'データ削除
                             wRet = m_clsTkBnr.FncDelete(PI_Kbn, wTyp.CD, False, PO_ErrMsg)
                             If wRet <> 0 Then Exit Try
                         Case MstDef.defKousin.Add
-                            FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text &
+                            FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm &
                              ", コード：" & wTyp.CD)
                             'データ追加
                             wRet = m_clsTkBnr.FncInsert(wTyp, False, PO_ErrMsg)
                             If wRet <> 0 Then Exit Try
                         Case MstDef.defKousin.Upd
-                            FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text &
+                            FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm &
                              ", コード：" & wTyp.CD)
                             'データ更新
                             wRet = m_clsTkBnr.FncUpdate(wTyp, False, PO_ErrMsg)
@@ -837,6 +840,7 @@ Partial Public Class FRM_M21_001
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
 
                 For wRow = 0 To .RowCount - 2
@@ -884,6 +888,7 @@ Partial Public Class FRM_M21_001
                 Next
 
             End With
+            End Sub))
 
             '更新処理
             If SirskBnrWriteList(PI_Kbn, wTypList, wMsg) < 0 Then Exit Try
