@@ -20,6 +20,7 @@ Partial Public Class FRM_M21_001
         Try
 
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             ' A missing or empty list counts as success, and no transaction is opened.
             If PI_WriteData Is Nothing Then
@@ -47,7 +48,7 @@ Partial Public Class FRM_M21_001
                 Select Case uf_data.KousinSiji
                     Case MstDef.defKousin.Del
                         'write_sql
-                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsSkBnr.FncDelete(PI_Kbn, uf_data.CD, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             ' Exit Function leaves the result at -255, so the Finally block sees a
@@ -58,7 +59,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Add
                         'write_sql
-                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsSkBnr.FncInsert(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             ' As with the delete, -255 stays, so the whole batch is rolled back,
@@ -68,7 +69,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Upd
                         'write_sql
-                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsSkBnr.FncUpdate(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -123,6 +124,7 @@ Partial Public Class FRM_M21_001
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With Me.spdMaster.ActiveSheet
 
                 ' The last sheet row is never read, so nothing typed into it is saved.
@@ -176,6 +178,7 @@ Partial Public Class FRM_M21_001
                 Next
 
             End With
+            End Sub))
 
             ' The write function's error text comes back in sqlstr and is shown by the Finally
             ' block. An empty list is still passed and returns 0 without a transaction.
@@ -219,6 +222,7 @@ Partial Public Class FRM_M21_001
         Try
 
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             If PI_WriteData Is Nothing Then
                 Return 0
@@ -243,7 +247,7 @@ Partial Public Class FRM_M21_001
                 Select Case uf_data.KousinSiji
                     Case MstDef.defKousin.Del
                         'write_sql
-                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsHnBnr.FncDelete(PI_Kbn, uf_data.CD, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             ' As in the other write lists, -255 stays, so the Finally block rolls
@@ -253,7 +257,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Add
                         'write_sql
-                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsHnBnr.FncInsert(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -261,7 +265,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Upd
                         'write_sql
-                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsHnBnr.FncUpdate(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -311,6 +315,7 @@ Partial Public Class FRM_M21_001
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With Me.spdMaster.ActiveSheet
 
                 For lngI = 0 To .RowCount - 2
@@ -352,6 +357,7 @@ Partial Public Class FRM_M21_001
                 Next
 
             End With
+            End Sub))
 
             ' Errors come back in sqlstr and are shown by the Finally block.
             If SoukoBnrWriteList(wkList, sqlstr) < 0 Then
@@ -392,6 +398,7 @@ Partial Public Class FRM_M21_001
         Try
 
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             If PI_WriteData Is Nothing Then
                 Return 0
@@ -416,7 +423,7 @@ Partial Public Class FRM_M21_001
                 Select Case uf_data.KousinSiji
                     Case MstDef.defKousin.Del
                         'write_sql
-                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         ' This delete takes only the code, with no division.
                         rtn = Me.m_clsSoBnr.FncDelete(uf_data.CD, False, PO_ErrMsg)
                         If rtn <> 0 Then
@@ -427,7 +434,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Add
                         'write_sql
-                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsSoBnr.FncInsert(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -435,7 +442,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Upd
                         'write_sql
-                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsSoBnr.FncUpdate(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -484,6 +491,7 @@ Partial Public Class FRM_M21_001
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With Me.spdMaster.ActiveSheet
 
                 For lngI = 0 To .RowCount - 2
@@ -524,6 +532,7 @@ Partial Public Class FRM_M21_001
                 Next
 
             End With
+            End Sub))
 
             If TikuBnrWriteList(wkList, sqlstr) < 0 Then
                 Exit Try
@@ -563,6 +572,7 @@ Partial Public Class FRM_M21_001
         Try
 
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             If PI_WriteData Is Nothing Then
                 Return 0
@@ -587,7 +597,7 @@ Partial Public Class FRM_M21_001
                 Select Case uf_data.KousinSiji
                     Case MstDef.defKousin.Del
                         'write_sql
-                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         ' Takes only the code, with no division.
                         rtn = Me.m_clsTiku.FncDelete(uf_data.CD, False, PO_ErrMsg)
                         If rtn <> 0 Then
@@ -597,7 +607,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Add
                         'write_sql
-                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsTiku.FncInsert(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -605,7 +615,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Upd
                         'write_sql
-                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsTiku.FncUpdate(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -654,6 +664,7 @@ Partial Public Class FRM_M21_001
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With Me.spdMaster.ActiveSheet
 
                 For lngI = 0 To .RowCount - 2
@@ -694,6 +705,7 @@ Partial Public Class FRM_M21_001
                 Next
 
             End With
+            End Sub))
 
             If TaniWriteList(wkList, sqlstr) < 0 Then
                 Exit Try
@@ -733,6 +745,7 @@ Partial Public Class FRM_M21_001
         Try
 
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             If PI_WriteData Is Nothing Then
                 Return 0
@@ -757,7 +770,7 @@ Partial Public Class FRM_M21_001
                 Select Case uf_data.KousinSiji
                     Case MstDef.defKousin.Del
                         'write_sql
-                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         ' Takes only the code, with no division.
                         rtn = Me.m_clsTani.FncDelete(uf_data.CD, False, PO_ErrMsg)
                         If rtn <> 0 Then
@@ -767,7 +780,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Add
                         'write_sql
-                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsTani.FncInsert(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -775,7 +788,7 @@ Partial Public Class FRM_M21_001
 
                     Case MstDef.defKousin.Upd
                         'write_sql
-                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & uf_data.CD)
+                        FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & uf_data.CD)
                         rtn = Me.m_clsTani.FncUpdate(uf_data, False, PO_ErrMsg)
                         If rtn <> 0 Then
                             Exit Function
@@ -824,6 +837,7 @@ Partial Public Class FRM_M21_001
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With Me.spdMaster.ActiveSheet
 
                 For lngI = 0 To .RowCount - 2
@@ -864,6 +878,7 @@ Partial Public Class FRM_M21_001
                 Next
 
             End With
+            End Sub))
 
             ' Errors come back in sqlstr and are shown by the Finally block.
             If KeisyoWriteList(wkList, sqlstr) < 0 Then
