@@ -31,6 +31,7 @@ Partial Public Class FRM_M21_001
         KeisyoWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -59,7 +60,7 @@ Partial Public Class FRM_M21_001
                     Case MstDef.defKousin.Del
                         ' The log entry is written before the delete, so it remains even when the
                         ' delete fails and the batch is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsKeisyo.FncDelete(udtData.CD, False, PO_ErrMsg)
                         ' GoTo EndSub leaves the Try with the result still -255. PO_ErrMsg keeps
                         ' whatever the failed call wrote into it.
@@ -67,13 +68,13 @@ Partial Public Class FRM_M21_001
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsKeisyo.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsKeisyo.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select
@@ -322,6 +323,7 @@ EndSub:
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
                 ' Same classification as KousinMitTekiyo. Add and Upd here also send NM2 from
                 ' column 4, and both names go to NM1 and NM2 of gtypTekiyou.
@@ -365,6 +367,7 @@ EndSub:
                 Next
 
             End With
+            End Sub))
 
             '更新対象があれば
             If TekiyouWriteList(lstData, strMsg) < C_NORMAL Then GoTo ErrorExit
@@ -409,6 +412,7 @@ ErrorExit:
         TekiyouWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -436,19 +440,19 @@ ErrorExit:
                     Case MstDef.defKousin.Del
                         ' Logged before the call, so the entry remains even if the call fails and
                         ' is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsTekiyou.FncDelete(udtData.CD, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsTekiyou.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsTekiyou.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select
@@ -499,6 +503,7 @@ EndSub:
         Try
 
             '更新情報を取得
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
                 ' Same classification as KousinMitTekiyo. Add and Upd also send NM2 from column 4.
                 For i = 0 To .RowCount - 2
@@ -541,6 +546,7 @@ EndSub:
                 Next
 
             End With
+            End Sub))
 
             '更新対象があれば
             If BikouWriteList(lstData, strMsg) < C_NORMAL Then GoTo ErrorExit
@@ -585,6 +591,7 @@ ErrorExit:
         BikouWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -612,19 +619,19 @@ ErrorExit:
                     Case MstDef.defKousin.Del
                         ' Logged before the call, so the entry remains even if the call fails and
                         ' is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsBikou.FncDelete(udtData.CD, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsBikou.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsBikou.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select
