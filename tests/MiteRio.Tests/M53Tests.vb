@@ -24,6 +24,7 @@ Public Class M53Tests
     Protected Overrides Sub Cleanup()
         For Each sql As String In New String() {
                 "DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @kai AND SOUKO_CD = 'ZS53'",
+                "DELETE FROM M53_SOUKO_HIN WHERE KAISYA_CD = @kai AND HIN_CD IN ('ZH53A', 'ZH53B')",
                 "DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD IN ('ZH53A', 'ZH53B')",
                 "DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD = 'ZS53'",
                 "DELETE FROM C16_OPERATION_LOG WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'",
@@ -69,6 +70,27 @@ Public Class M53Tests
         Assert.Equal("20260501", rows(1)("ST_KAZN_YMD").ToString.Trim)
         Assert.Equal(20D, CDec(rows(1)("ST_KAZN_SUR")))
         Assert.Equal(2000D, CDec(rows(1)("ST_KAZN_KIN_NUKI")))
+    End Sub
+
+    ''' <summary>一括登録（FRM_FK19）：倉庫 ZS53 で検索した後に倉庫コードを変えて OK を押しても、検索した倉庫に登録すること</summary>
+    <Fact>
+    Public Sub FK19_OK_RegistersUnderTheWarehouseSearched()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SIYO_KBN) VALUES (@kai, 'ZS53', N'倉庫', N'倉庫', 1)", 0, New SqlParameter("@kai", C_KAI))))
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, SIYO_KBN) VALUES (@kai, 'ZH53A', 'ZH53A', 'ZH53A', 1, 1)", 0, New SqlParameter("@kai", C_KAI))))
+        Using f As New FRM_FK19()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtSoukoCd").Text = "ZS53"
+            Ctl(Of Control)(f, "txtHinCdFr").Text = "ZH53A"
+            Ctl(Of Control)(f, "txtHinCdTo").Text = "ZH53A"
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(t) Application.DoEvents()))
+            Ctl(Of Control)(f, "txtSoukoCd").Text = "0001"
+            Ctl(Of ListView)(f, "lstView").Items(0).Checked = True
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnOK").PerformClick(), Sub(t) Application.DoEvents()))
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT SOUKO_CD FROM M53_SOUKO_HIN WHERE KAISYA_CD = @kai AND HIN_CD = 'ZH53A'", ds, "M53", New SqlParameter("@kai", C_KAI))
+        Assert.Equal({"ZS53"}, ds.Tables("M53").Rows.Cast(Of DataRow).Select(Function(r) r("SOUKO_CD").ToString.Trim).ToArray())
     End Sub
 
 End Class

@@ -122,6 +122,22 @@ Public Class M59Tests
     End Sub
 
     <Fact>
+    Public Sub F5_CodeOfARowMarkedForDeletion_IsSavedInAnotherRow()
+        Using f As New PartsCompositionForm()
+            f.Show()
+            Application.DoEvents()
+            Assert.Empty(Open(f, "ZK01"))
+            Ctl(Of FpSpread)(f, "spdMeisai").ActiveSheet.Cells(0, PartsCompositionForm.enmCol.DelBtn).Value = True
+            EnterCell(f, 2, PartsCompositionForm.enmCol.HinCd, "ZKB1")
+            EnterCell(f, 2, PartsCompositionForm.enmCol.Sur, "5")
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(texts) WaitIdle(f)))
+        End Using
+        Dim bd As DataTable = Lines("ZK01")
+        Assert.Equal({"ZKB2", "ZKB1"}, bd.Rows.Cast(Of DataRow).Select(Function(r) r("HIN_CD").ToString.Trim).ToArray())
+        Assert.Equal(5D, CDec(bd.Rows(1)("SUR")))
+    End Sub
+
+    <Fact>
     Public Sub F5_ProductAsItsOwnComponent_IsRefused()
         Using f As New PartsCompositionForm()
             f.Show()
