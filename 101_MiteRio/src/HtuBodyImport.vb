@@ -780,9 +780,7 @@ EXT:
             End If
 
             'データレコードの行数を調べる
-            If PO_sLineArray.Length < intStart Then
-                ' Fails only when a header is expected and the file has no lines at all. An empty
-                ' file without a header passes and yields zero rows.
+            If PO_sLineArray.Length <= intStart Then
                 PO_ErrMsg = "テキストファイル内に取込可能なデータがありません。"
                 GoTo EXT
             End If
