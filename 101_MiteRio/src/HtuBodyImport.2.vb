@@ -916,7 +916,7 @@ Partial Module HtuBodyImport
                     End Select
             End Select
             'キー項目の場合
-            If (PI_OneKmk.isHdCol) Then PO_strImpKey = PO_strImpKey & PO_newRow.Item(PI_OneKmk.ID).ToString
+            If (PI_OneKmk.isHdCol) Then PO_strImpKey = PO_strImpKey & PO_newRow.Item(PI_OneKmk.ID).ToString.Length.ToString & ":" & PO_newRow.Item(PI_OneKmk.ID).ToString
 
             ' 0 is reached even when validation errors were recorded above. Those are carried by
             ' PO_blnErrFlg and the error list, not by the return value.
