@@ -878,11 +878,11 @@ PROC_EXIT:
             If PI_OneKmk.isHdCol = True Then
                 ' Each header column appends its value as stored in the row, after any correction
                 ' above. A code cleared to C_INIT_STR or a flag replaced by 0 enters the key in
-                ' that form. Values are joined with no separator, so header values "12" and "3"
-                ' give the same key text as "1" and "23". The key is appended on every path that
-                ' reaches PROC_EXIT, including the GoTo from the DENKU_CD branch, but not after an
-                ' exception or an early Return.
-                PO_strImpKey &= PO_newRow(PI_OneKmk.ID).ToString
+                ' that form. Each value is preceded by its length and a colon, so header values
+                ' "12" and "3" give a different key text from "1" and "23". The key is appended on
+                ' every path that reaches PROC_EXIT, including the GoTo from the DENKU_CD branch,
+                ' but not after an exception or an early Return.
+                PO_strImpKey &= PO_newRow(PI_OneKmk.ID).ToString.Length.ToString & ":" & PO_newRow(PI_OneKmk.ID).ToString
             End If
             ' Reaching this point means only that no exception occurred. PO_blnErrFlg may already
             ' be True from a data check.
