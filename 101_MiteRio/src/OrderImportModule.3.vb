@@ -1017,12 +1017,12 @@ Partial Module OrderImportModule
             '登録データKey作成
             If PI_OneKmk.isHdCol = True Then
                 ' A header column appends its value as stored after the checks above. A cleared
-                ' code adds "" and a blank price flag adds "-1". Values are joined with no
-                ' separator, so "A1" then "23" and "A12" then "3" both give "A123". This step is
-                ' skipped when a lookup or decimal check jumped to ExitHandler. Every ID marked as
-                ' a header column needs a row column of the same name, even with no Case above; a
-                ' missing column raises an exception, which the Catch turns into -255.
-                PO_strImpKey = PO_strImpKey & PO_newRow(PI_OneKmk.ID).ToString
+                ' code adds "" and a blank price flag adds "-1". Each value is preceded by its
+                ' length and a colon, so "A1" then "23" and "A12" then "3" give different keys.
+                ' This step is skipped when a lookup or decimal check jumped to ExitHandler. Every
+                ' ID marked as a header column needs a row column of the same name, even with no
+                ' Case above; a missing column raises an exception, which the Catch turns into -255.
+                PO_strImpKey = PO_strImpKey & PO_newRow(PI_OneKmk.ID).ToString.Length.ToString & ":" & PO_newRow(PI_OneKmk.ID).ToString
             End If
 
             ReadImportDataToNewRow_Jyu = 0
