@@ -607,8 +607,8 @@ Public Class CLS_M41_SirskBnr
             '使用されていないかチェック
             intRtn = FncDeleteCheck(PI_Kbn, PI_Cd, PO_ErrMsg)
 
-            ' FncDeleteCheck reports a record still in use as -255 with PO_ErrMsg already filled
-            ' in, so that case leaves here with -255 and the usage message; only 0 lets the delete
+            ' FncDeleteCheck reports a record still in use as 15 with PO_ErrMsg already filled
+            ' in, so that case leaves here with -105 and the usage message; only 0 lets the delete
             ' go on.
             If intRtn < 0 Then
                 Exit Try
@@ -859,6 +859,7 @@ Public Class CLS_M41_SirskBnr
             '使われている場合
             If Rtn = Com01Def.Com01Err.Ok Then
                 PO_ErrMsg = "この仕入先分類は" & ErrTblNm & "で使用されているため削除できません(仕入先分類区分[" & PI_DelKbn & "]、仕入先分類コード[" & PI_DelCd & "])"
+                FncDeleteCheck = 15
                 '使われていない場合
             ElseIf Rtn = Com01Def.Com01Err.Inv Then
                 vDSet.Dispose()
