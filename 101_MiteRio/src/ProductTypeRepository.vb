@@ -868,8 +868,7 @@ Exit_Renamed:
             '使用チェック
             intChkRtn = FncDeleteCheck(PI_Cd, PO_ErrMsg)
             ' The usage check runs before the transaction starts. A use in one of the six body
-            ' tables comes back as -255 with a message and is returned unchanged. Only a use
-            ' in the product master (15) is mapped to -105.
+            ' tables or in the product master comes back as 15 and is mapped to -105.
             If intChkRtn < 0 Then
                 GoTo Err_Renamed
             End If
@@ -1118,6 +1117,7 @@ Exit_Renamed:
                 Select Case intReturn
                     Case 0
                         PO_ErrMsg = "この商品種別は" & strMsg & "で使用されているため削除できません(商品種別コード[" & PI_DelCd & "])"
+                        intRtnCs = 15
                         GoTo Err_Renamed
                     Case Com01Def.Com01Err.Inv
                     Case Else
