@@ -650,9 +650,8 @@ Public Class CLS_M31_TokskBnr
 
             '得意先分類コードが使われているかを確認
             iRet = FncDeleteCheck(PI_Kbn, PI_Cd, PO_ErrMsg)
-            ' The usage check runs before the transaction and the lock. A negative result covers
-            ' both "in use" and a failed check, and FncDelete then returns -255 with the check's
-            ' message.
+            ' The usage check runs before the transaction and the lock. A failed check returns
+            ' -255 and "in use" returns -105, each with the check's message.
             If iRet < 0 Then
                 Exit Function
             ElseIf iRet = Com01Def.Com01Err.Inv Then
@@ -901,11 +900,12 @@ Public Class CLS_M31_TokskBnr
             ds = New DataSet
             Com01Err = _dataAccess.ExecuteAdapter(strSql, ds, "")
             ' An Ok result is taken to mean the classification is used by the customer master,
-            ' which blocks the delete. Only Inv lets FncDeleteCheck return 0. Every other outcome
-            ' returns -255 with a message.
+            ' which blocks the delete with Inv (15). Only Inv from the read lets FncDeleteCheck
+            ' return 0. Every other outcome returns -255 with a message.
             If Com01Err = Com01Def.Com01Err.Ok Then
 
                 PO_ErrMsg = "この得意先分類は" & TableNm & "で使用されているため削除できません(得意先分類区分[" & PI_DelKbn & "]、得意先分類コード[" & PI_DelCd & "])"
+                FncDeleteCheck = Com01Def.Com01Err.Inv
 
                 Exit Function
 
