@@ -790,8 +790,8 @@ Public Class CLS_M34_Chokuso
 
             '使用チェック
             lngRtn = FncDeleteCheck(PI_Cd, PO_ErrMsg)
-            ' An in-use entry and a failed check both come back as -255, and both end here before
-            ' any transaction is started.
+            ' A failed check comes back as -255 and an in-use entry as 15, and both end here
+            ' before any transaction is started.
             If lngRtn < 0 Then
                 Exit Function
             End If
@@ -1005,6 +1005,7 @@ Public Class CLS_M34_Chokuso
                 '該当データあり
                 If ComRtn = Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "この直送先は使用されているため削除できません(" & CheckList(i).TableLabel & "　直送先コード[" & PI_DelCd & "])"
+                    FncDeleteCheck = 15
                     Exit Function
 
                     '該当データなし
