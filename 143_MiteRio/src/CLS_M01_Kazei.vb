@@ -888,8 +888,8 @@ Public Class CLS_M01_Kazei
 
       PO_ErrMsg = ""
 
-      ' The usage check runs before the transaction and the lock. Any failure here, including "in
-      ' use", returns -255 with the message from FncDeleteCheck.
+      ' The usage check runs before the transaction and the lock. A failure here returns -255,
+      ' and "in use" -105, with the message from FncDeleteCheck.
       lngStatus = FncDeleteCheck(PI_KazeiCd, PO_ErrMsg)
       If lngStatus < 0 Then
         Exit Try
@@ -1508,6 +1508,7 @@ Public Class CLS_M01_Kazei
   '  PO_ErrMsg     ：エラー時のエラーメッセージの設定先
   '戻値：
   ' 0        ：正常終了
+  ' 15       ：他で使用されている
   '         負の数等	：異常終了
   '-------------------------------------------------------------------------------
   Public Function FncDeleteCheck(ByVal PI_DelCd As String, ByRef PO_ErrMsg As String) As Integer
@@ -1583,9 +1584,10 @@ Public Class CLS_M01_Kazei
         lds_KaziMst = New Data.DataSet
         udt_Com01Err = m_Com01.ExecuteAdapter(strSql, lds_KaziMst, "")
         ' Ok means at least one referencing row was found and Inv means none. The check stops with
-        ' -255 at the first table that uses the code.
+        ' 15 at the first table that uses the code.
         If udt_Com01Err = Com01Def.Com01Err.Ok Then
           PO_ErrMsg = "この課税区分は" & strErrTblName & "で使用されているため削除できません(課税区分コード[" & PI_DelCd & "])"
+          FncDeleteCheck = 15
           Exit Try
         ElseIf udt_Com01Err <> Com01Def.Com01Err.Inv Then
           PO_ErrMsg = strErrTblName & "での使用チェックに失敗しました(課税区分コード[" & PI_DelCd & "])"
@@ -1625,6 +1627,7 @@ Public Class CLS_M01_Kazei
         If udt_Com01Err = Com01Def.Com01Err.Ok Then
           ' エラーメッセージの設定
           PO_ErrMsg = "この課税区分は運用設定で" & strEmessage & "に指定されているため削除できません" & "(課税区分コード[" & PI_DelCd & "])"
+          FncDeleteCheck = 15
           Exit Try
         ElseIf udt_Com01Err <> Com01Def.Com01Err.Inv Then
           ' エラーメッセージの設定
@@ -1636,7 +1639,7 @@ Public Class CLS_M01_Kazei
 
       Next lint_Idx
 
-      ' Only 0 or -255 is returned.
+      ' Only 0, 15 (in use) or -255 is returned.
       FncDeleteCheck = 0
 
     Catch ee As Exception
