@@ -100,7 +100,7 @@ Partial Public Class FRM_D01_001
                                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(15).Dan, .Fld(15).Retu, wkGaikaTanka, False)
 
                                     '売上外貨単価が異なる場合は再設定
-                                    If txtRate.Value = 0 Then
+                                    If txtRate.Value.GetValueOrDefault() = 0 Then
                                         wkHGenTnk = 0
                                     Else
                                         ' Yen price = foreign price × rate, rounded to
