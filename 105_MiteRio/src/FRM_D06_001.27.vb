@@ -425,7 +425,7 @@ Partial Public Class FRM_D06_001
                         End With
 
                         '外貨単価をレートで内貨単価に換算
-                        If txtRate.Value = 0 Then
+                        If txtRate.Value.GetValueOrDefault() = 0 Then
                             WidURI_TNK = 0
                         Else
                             ' Example: a foreign price of 12.5 at rate 150 gives 1875, rounded to
