@@ -203,7 +203,7 @@ Partial Public Class FRM_D06_001
                 wTkSu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(20).Dan, .Fld(20).Retu)          '外貨単価（入力）
 
                 '2020.01.30　消費税正規対応  ---------------begin
-                If txtRate.Value = 0 Then
+                If txtRate.Value.GetValueOrDefault() = 0 Then
                     wGairkin = 0
                 Else
                     '2020.01.30　消費税正規対応  ---------------end
@@ -343,7 +343,7 @@ Partial Public Class FRM_D06_001
                 wDmy = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(21).Dan, .Fld(21).Retu)
 
                 '2020.01.30 消費税正規対応  ---------------begin
-                If txtRate.Value = 0 Then
+                If txtRate.Value.GetValueOrDefault() = 0 Then
                     wGaiKin = 0
                 Else
                     '2020.01.30 消費税正規対応  ---------------end
