@@ -380,7 +380,7 @@ Partial Public Class FRM_D31_001
                             spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, _
                             m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WK_KIHON_TANKA)
                         ' A rate of 0 gives a cost price of 0 and no conversion is done.
-                        If txtRate.Value = 0 Then
+                        If txtRate.Value.GetValueOrDefault() = 0 Then
                             WK_GATanka = 0
                         Else
                             ' The cost price is the foreign price times the rate. It is rounded to
