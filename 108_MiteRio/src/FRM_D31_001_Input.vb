@@ -173,7 +173,7 @@ Partial Public Class FRM_D31_001
             WK_GaiTanka = SpdComm.GetCellValue_Decimal(spd1_Main, m_SpdInfo.Fld(19).Dan + PI_FirstRow, m_SpdInfo.Fld(19).Retu)
 
             ' With a rate of 0 the yen price is set to 0 instead of being rounded.
-            If txtRate.Value = 0 Then
+            If txtRate.Value.GetValueOrDefault() = 0 Then
                 WK_Tanka = 0
 
             Else
@@ -304,7 +304,7 @@ Partial Public Class FRM_D31_001
             '－－－金額取得
             WK_GaiKin = SpdComm.GetCellValue_Decimal(spd1_Main, m_SpdInfo.Fld(20).Dan + PI_FirstRow, m_SpdInfo.Fld(20).Retu)
 
-            If txtRate.Value = 0 Then
+            If txtRate.Value.GetValueOrDefault() = 0 Then
                 WK_Kin = 0
             Else
                 WK_Kin = CDec(Com07.COM07_RoundDecimal(WK_GaiKin * txtRate.Value, 0, CType(m_Sirsk.KNG_HSU_FL, Com07.Com07_RoundKbn), False))
