@@ -436,11 +436,11 @@ Partial Public Class FRM_D11_001
                                     End If
 
                                     With gusrFK02_Tekiyou
-                                        EditorUpdateFromCell()
-
                                         ' The product name cell gets both remark name parts joined
                                         ' with no separator.
                                         Call SetCellValue_String(spd1_Main, lngRowMin + m_SpdInfo.Fld(fldId.HIN_NM1).Dan, m_SpdInfo.Fld(fldId.HIN_NM1).Retu, .TEKI_NM1 & .TEKI_NM2, True)
+
+                                        EditorUpdateFromCell()
                                     End With
 
                                 End If
