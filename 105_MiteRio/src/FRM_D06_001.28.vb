@@ -121,7 +121,7 @@ Partial Public Class FRM_D06_001
 
                                 SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(fldId.GAI_TANKA).Dan, m_SpdInfo.Fld(fldId.GAI_TANKA).Retu, WW_GAI_KIN_Hin)
                                 ' A zero rate sets the yen unit price to 0 instead of multiplying.
-                                If txtRate.Value = 0 Then
+                                If txtRate.Value.GetValueOrDefault() = 0 Then
                                     WW_TANKA_Hin = 0
                                 Else
                                     ' The yen unit price is the foreign unit price times the rate,
