@@ -2,6 +2,7 @@
 
 Imports System.ComponentModel
 Imports System.Data.SqlClient
+Imports System.Reflection
 Imports FarPoint.Win.Spread
 Imports Xunit
 
@@ -67,21 +68,25 @@ Public Class D01Tests
             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN), New SqlParameter("@nm", "見積テスト商品"))))
     End Sub
 
+    ''' <summary>画面を表示し、得意先を入れて Enter（新規入力・明細の初期行へ）、担当者を入れる</summary>
+    Private Shared Sub StartNewQuotation(ByVal f As FRM_D01_001)
+        f.Show()
+        Application.DoEvents()
+        Dim tok As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTokskCd")
+        tok.Text = C_TOK
+        tok.Modified = True
+        Invoke(f, "txtTokskCd_KeyDown", tok, New KeyEventArgs(Keys.Enter))
+        Application.DoEvents()
+        Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+        tan.Text = "9999"
+        tan.Modified = True
+        Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+    End Sub
+
     ''' <summary>画面で新規の見積（商品 5 個 × 1000 円）を入れて F5：出たメッセージ</summary>
     Private Function SaveNewQuotation() As List(Of String)
         Using f As New FRM_D01_001()
-            f.Show()
-            Application.DoEvents()
-            '得意先を入れて Enter：新規入力（明細の初期行）へ
-            Dim tok As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTokskCd")
-            tok.Text = C_TOK
-            tok.Modified = True
-            Invoke(f, "txtTokskCd_KeyDown", tok, New KeyEventArgs(Keys.Enter))
-            Application.DoEvents()
-            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
-            tan.Text = "9999"
-            tan.Modified = True
-            Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
+            StartNewQuotation(f)
             '明細の見出しは見積の項目（数量・単価の列）
             Dim hd As FarPoint.Win.Spread.ColumnHeader = Ctl(Of FpSpread)(f, "spd1").ActiveSheet.ColumnHeader
             Assert.Equal("見積数量", hd.Cells(1, 7).Text)
@@ -116,6 +121,23 @@ Public Class D01Tests
         Assert.Equal(5000D, CDec(rows(0)("KIN")))
         Assert.Equal(3000D, CDec(rows(0)("GEN_ZEIOFF")))
         Assert.Contains("見積No[" & rows(0)("MIT_NO").ToString.Trim & "]で登録しました。", msgs)
+    End Sub
+
+    ''' <summary>明細の摘要（項目21 のコンボ）で文字の先頭にカーソルがあるとき、← で左のセルへ移ること</summary>
+    <Fact>
+    Public Sub LeftKey_AtStartOfRemarks_MovesToPreviousCell()
+        AddMasters()
+        Using f As New FRM_D01_001()
+            StartNewQuotation(f)
+            EnterCell(f, 4, C_HIN)
+            Dim info As SpdComm2.gtypSpdInfo = CType(GetType(FRM_D01_001).GetField("m_SpdInfo", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+            Invoke(f, "ShowEditor", info.Fld(21).Dan, info.Fld(21).Retu, False, False)
+            Dim cbo As GrapeCity.Win.Editors.GcComboBox = Ctl(Of GrapeCity.Win.Editors.GcComboBox)(f, "cboEditor_Bikou")
+            cbo.Text = "ABC"
+            cbo.Select(0, 0)
+            Invoke(f, "FncItiranKeyDown", cbo, New KeyEventArgs(Keys.Left))
+            Assert.NotEqual(info.Fld(21).Retu, CInt(GetType(FRM_D01_001).GetField("m_curCol", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
+        End Using
     End Sub
 
     ''' <summary>004 海外文書(見積)（DL41）：海外の得意先の見積を見積No の範囲で検索し、エクセル（F11）で見積書のファイルを書くこと</summary>
