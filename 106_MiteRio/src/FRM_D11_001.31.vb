@@ -428,7 +428,7 @@ Partial Public Class FRM_D11_001
                             End With
 
                             'レート算出確定単価を算出
-                            If txtRate.Value = 0 Then
+                            If txtRate.Value.GetValueOrDefault() = 0 Then
                                 L_INP_TNK = 0
                             Else
                                 ' Example: 12.5 × rate 150 = 1875, rounded to
