@@ -180,7 +180,7 @@ Partial Public Class FRM_D06_001
                                         '表示単価
                                         UriTnk2 = System.Math.Abs(UriTnk2) * m_Denku(idx_Denku).TANKA_FUGO
                                         '戻り値の単価をセットする。
-                                        If txtEditorNum.Value.Value <> UriTnk2 Then
+                                        If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> UriTnk2 Then
                                             With txtEditorNum
                                                 .Value = UriTnk2
                                                 .Modified = True
@@ -240,7 +240,7 @@ Partial Public Class FRM_D06_001
                                 If FK18Uri.ShowSansyo(Me, m_Toksk.CD.Trim, value_Hinmei, m_Target.TUKA_CD, value_UriTnk_Fg, value_TaniCd) = 0 Then
                                     value_UriTnk_Fg = System.Math.Abs(value_UriTnk_Fg) * m_Denku(idx_Denku).TANKA_FUGO
                                     '戻り値の単価をセットする。
-                                    If txtEditorNum.Value.Value <> value_UriTnk_Fg Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> value_UriTnk_Fg Then
                                         With txtEditorNum
                                             .Value = value_UriTnk_Fg
                                             .Modified = True
