@@ -53,7 +53,7 @@ Partial Public Class FRM_D21_001
                                     ' The editor is written back only when the signed price
                                     ' differs from what it already holds, so picking the current
                                     ' price leaves the row untouched.
-                                    If Me.txtEditorNum.Value.Value <> o_tanka Then
+                                    If Not Me.txtEditorNum.Value.HasValue OrElse Me.txtEditorNum.Value.Value <> o_tanka Then
                                         Me.txtEditorNum.Value = o_tanka
                                         ' Modified is raised only while the value is pushed to the
                                         ' cell, and the editor leaves this step with Modified
@@ -80,7 +80,7 @@ Partial Public Class FRM_D21_001
                                 If FK08.ShowSirTnkBox_Gai(Me, m_FK08SirTnkArg, PW_DenkuPrefix, PW_TankaFugo, m_Target.TUKA_CD, m_Target.GAI_TANKA_KETA, o_tanka) = 0 Then
 
                                     o_tanka = Math.Abs(o_tanka) * m_DenkuHtu(PW_DenkuIdx).TANKA_FUGO     '符号反転
-                                    If Me.txtEditorNum.Value.Value <> o_tanka Then
+                                    If Not Me.txtEditorNum.Value.HasValue OrElse Me.txtEditorNum.Value.Value <> o_tanka Then
                                         Me.txtEditorNum.Value = o_tanka
                                         Me.txtEditorNum.Modified = True
                                         CellUpdateFromEditor(Nothing)
@@ -106,7 +106,7 @@ Partial Public Class FRM_D21_001
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim, PW_DenkuPrefix, m_Target.TUKA_CD, o_tanka, PW_TankaFugo) = 0 Then
 
                                 o_tanka = Math.Abs(o_tanka) * m_DenkuHtu(PW_DenkuIdx).TANKA_FUGO     '符号反転
-                                If Me.txtEditorNum.Value.Value <> o_tanka Then
+                                If Not Me.txtEditorNum.Value.HasValue OrElse Me.txtEditorNum.Value.Value <> o_tanka Then
                                     Me.txtEditorNum.Value = o_tanka
                                     Me.txtEditorNum.Modified = True
                                     CellUpdateFromEditor(Nothing)
@@ -129,7 +129,7 @@ Partial Public Class FRM_D21_001
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim, PW_DenkuPrefix, m_Target.TUKA_CD, o_tanka, PW_TankaFugo) = 0 Then
 
                                 o_tanka = Math.Abs(o_tanka) * m_DenkuHtu(PW_DenkuIdx).TANKA_FUGO     '符号反転
-                                If Me.txtEditorNum.Value.Value <> o_tanka Then
+                                If Not Me.txtEditorNum.Value.HasValue OrElse Me.txtEditorNum.Value.Value <> o_tanka Then
                                     Me.txtEditorNum.Value = o_tanka
                                     Me.txtEditorNum.Modified = True
                                     CellUpdateFromEditor(Nothing)
