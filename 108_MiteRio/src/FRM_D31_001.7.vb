@@ -278,7 +278,7 @@ Partial Public Class FRM_D31_001
                                     '商品に対する対象取引先の標準単価に更新.
                                     curTanG = Math.Abs(curTanG) * m_DenkuSir(intDnki).TANKA_FUGO
                                     ' The cell is written only when the price actually changes.
-                                    If txtEditorNum.Value.Value <> curTanG Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanG Then
                                         txtEditorNum.Value = curTanG
                                         txtEditorNum.Modified = True
                                         Call CellUpdateFromEditor(Nothing)
@@ -301,7 +301,7 @@ Partial Public Class FRM_D31_001
                                 ' TUKA_CD and GAI_TANKA_KETA.
                                 If FK08.ShowSirTnkBox_Gai(Me, m_FK08SirTnkArg, strTki, retGTanka, m_Target.TUKA_CD, m_Target.GAI_TANKA_KETA, curTanG) = 0 Then
                                     curTanG = Math.Abs(curTanG) * m_DenkuSir(intDnki).TANKA_FUGO
-                                    If txtEditorNum.Value.Value <> curTanG Then
+                                    If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanG Then
                                         txtEditorNum.Value = curTanG
                                         txtEditorNum.Modified = True
                                         Call CellUpdateFromEditor(Nothing)
