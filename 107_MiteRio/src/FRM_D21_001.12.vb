@@ -381,6 +381,8 @@ Partial Class FRM_D21_001
             If m_curEditor Is txtEditorStr_Cd OrElse m_curEditor Is txtEditorStr_Nm Then
                 If CType(m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 AndAlso CType(m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> GrapeCity.Win.Editors.ButtonVisibility.NotShown Then
                     CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                Else
+                    CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                 End If
             End If
 
