@@ -656,6 +656,8 @@ Partial Public Class FRM_D31_001
                 If DirectCast(m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 AndAlso _
                    DirectCast(m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> ButtonVisibility.NotShown Then
                     DirectCast(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                Else
+                    DirectCast(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                 End If
             End If
 
