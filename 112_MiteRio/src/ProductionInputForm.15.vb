@@ -551,6 +551,7 @@ Partial Public Class ProductionInputForm
 
             '再計算した中身をセットする
             If Not PI_ShowDisp Then
+                If wArg.LotLst.Count = 0 Then RtnCd = 100
                 '自動選択
                 For i = 0 To wArg.LotLst.Count - 1
                     ' Auto-select takes the first lot in list order with positive available stock
@@ -580,9 +581,7 @@ Partial Public Class ProductionInputForm
                         Exit For
                     End If
                     ' This is reached only when no earlier lot matched; if the last lot matches,
-                    ' Exit For leaves before this check. With an empty list the loop does not run,
-                    ' RtnCd keeps the 0 from CalcAllLotZaiko, and 0 is returned with nothing
-                    ' selected.
+                    ' Exit For leaves before this check. An empty list gives 100 before the loop.
                     If i = wArg.LotLst.Count - 1 Then
                         RtnCd = 100
                     End If
