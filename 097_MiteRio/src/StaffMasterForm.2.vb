@@ -54,6 +54,7 @@ Partial Public Class StaffMasterForm
                 If MessageBox.Show("入力内容は登録されていません。破棄してもよろしいですか？", "担当者登録", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
                     '「いいえ」の場合
                     '入力セルに戻す
+                    _tabRadioButtons(m_curSht).Checked = True
                     Call ShowEditor(spdMaster.ActiveSheet.ActiveRowIndex, spdMaster.ActiveSheet.ActiveColumnIndex)
                     Return
                 End If
