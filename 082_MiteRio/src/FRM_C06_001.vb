@@ -1087,7 +1087,7 @@ Public Class FRM_C06_001
                     'その他列を背景色グレーに変更
                     .Cells(PI_Row, enmCol.Cd, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     '行ヘッダの色も変更
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     'セルの編集可否を設定
                     If SetSpdCellLock(PI_Row, PI_Row, strMsgTitle) < 0 Then
