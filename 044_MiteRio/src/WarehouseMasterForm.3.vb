@@ -251,7 +251,7 @@ Partial Public Class WarehouseMasterForm
 
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor        ' 行の背景色
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
 
                 Else
                     ' A negative result means failure with strMsg filled in. Exit Sub still runs
