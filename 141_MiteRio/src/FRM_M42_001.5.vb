@@ -563,7 +563,7 @@ Partial Public Class FRM_M42_001
                     ' locked here.
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     If SetSpdCellLock(PI_Row, PI_Row, rMsg) < 0 Then Exit Sub
                 End If
