@@ -1105,7 +1105,7 @@ Partial Public Class FRM_C21_001
                 If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) Then
                     SetCellState(spdMaster.ActiveSheet, PI_Row, enmCol.Nengo, PI_Row, .ColumnCount - 1, genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, enmCol.Nengo, PI_Row, .ColumnCount - 1).BackColor = spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     Dim intResult As Integer = SetSpdCellLock(PI_Row, PI_Row, strErrMsg)     'セルのロック/アンロックを設定 
                     If intResult < 0 Then Exit Sub
