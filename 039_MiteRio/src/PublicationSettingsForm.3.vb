@@ -27,7 +27,7 @@ Partial Public Class PublicationSettingsForm
                 v.Cells(PI_Row, 2, PI_Row, v.ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
 
                 ''変更対象を指し示す背景色に変更
-                v.RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                v.RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
             Else
                 '削除されていない行
                 If SetSpdCellLock(PI_Row, PI_Row, strProcName) < 0 Then
