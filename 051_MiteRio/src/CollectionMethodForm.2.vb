@@ -533,7 +533,7 @@ Partial Public Class CollectionMethodForm
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 1, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 1, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                     '行の色を変える
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
                 Else
                     '回収・支払方法情報.マスタデータのセル単位ロック処理を呼び出し後、処理を抜ける
                     If SetSpdCellLock(PI_Row, strErrFuncNm) < 0 Then
