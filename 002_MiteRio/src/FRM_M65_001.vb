@@ -961,7 +961,7 @@ Public Class FRM_M65_001
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, enmCol.Cd, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, enmCol.Cd, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
 
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     '行クリックイベントなのでセルのチェックは消さない
                     If SetSpdCellLock(PI_Row, PI_Row, WK_ErrMsg) < 0 Then
