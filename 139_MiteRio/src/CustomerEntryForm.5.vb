@@ -601,7 +601,7 @@ Partial Public Class CustomerEntryForm
                 If CBool(.Cells(PI_Row, 1).Value) Then  '削除→ロック
                     SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     ' A row that is not deleted gets its normal per-column locks back from
                     ' SetSpdCellLock.
