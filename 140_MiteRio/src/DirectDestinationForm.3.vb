@@ -493,7 +493,7 @@ Partial Public Class DirectDestinationForm
 
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
 
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
                 Else
                     'セル状態設定処理（中で行背景色も設定する）
                     If SetSpdCellLock(PI_Row, PI_Row, wkString) < 0 Then
