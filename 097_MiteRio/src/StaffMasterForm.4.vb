@@ -20,7 +20,7 @@ Partial Public Class StaffMasterForm
 
                     '行全体を背景色に（削除チェックボックスは白）
                     .Cells(PI_Row, m_delCol + 1, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow          'カレント行は灰色ー（共通処理）
+                    .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow          'カレント行は灰色ー（共通処理）
                 Else
                     Select Case m_curSht
                         Case SheetKind.Jigyou
