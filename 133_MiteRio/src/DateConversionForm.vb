@@ -275,7 +275,7 @@ Public Class DateConversionForm
                     Call SpdComm.SetCellState(spdKijitu.ActiveSheet, PI_Row, enmCol.KijituMae, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
 
                     .Cells(PI_Row, enmCol.KijituMae, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-                    .RowHeader.Rows(m_curRow).BackColor = gcolorChangeRow
+                    .RowHeader.Rows(PI_Row).BackColor = gcolorChangeRow
 
                     Call SubChangeMode(MyMode.KijituChanged)
                 Else
