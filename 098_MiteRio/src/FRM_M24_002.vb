@@ -2160,7 +2160,7 @@ Public Class FRM_M24_002
                 Case MstDef.defKousin.Add
 
                     '選択された口座コードをキーに所属する口座個別一覧を DB から削除する
-                    If MDL_M24_Main.m_clsFuriTesuryo.FncDelete(Me.txtKozaCd.Text, True, PO_ErrMsg) < 0 Then
+                    If MDL_M24_Main.m_clsFuriTesuryo.FncDelete(Me.txtKozaCd.Text, False, PO_ErrMsg) < 0 Then
                         Exit Function
                     End If
 
