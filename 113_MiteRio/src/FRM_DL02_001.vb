@@ -96,7 +96,7 @@ Public Class FRM_DL02_001
                 ' the format FormClosing writes.
                 If strWork = CStr(FormWindowState.Maximized) Then
                     Me.WindowState = FormWindowState.Maximized
-                ElseIf strWork = CStr(FormWindowState.Normal) Then
+                ElseIf strWork = CStr(FormWindowState.Minimized) Then
                 Else
                     '通常表示の際
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", strWork) = 0 And Not strWork = "" Then
