@@ -224,10 +224,9 @@ Module MDL_LU52_Main
             End If
 
         Catch ex As Exception
-            ' Frame 1 is the caller of the method holding this Catch, so the message names that
-            ' caller, not the method that threw.
+            ' Main is the entry point and has no managed caller, so frame 0, Main itself, is named.
             Dim sf As New StackTrace()
-            SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, sf.GetFrame(1))
+            SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, sf.GetFrame(0))
         Finally
             ''多重起動チェック用Mutexを開放
             If mutexCreated = True Then
@@ -417,8 +416,8 @@ Module MDL_LU52_Main
 
 
             intret = FK01.FK01_WriteUnyoInfo(strPgID, strDocID, strKey, strValue, strErr, True, True, "", "", "", "") '運用情報を書込む
-            ' Returns False only when the write result is not CINT_RET_EXIST; after a caught
-            ' exception the message is shown and True is returned.
+            ' Returns False when the write result is not CINT_RET_EXIST; after a caught
+            ' exception the message is shown and False is returned as well.
             If intret.Equals(LU52_Const.CINT_RET_EXIST) = False Then
                 MessageBox.Show(LU52_Const.ERROR_DB_UNYO_SET, LU52_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return False
@@ -427,6 +426,7 @@ Module MDL_LU52_Main
         Catch ex As Exception
             Dim sf As New StackTrace()
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, sf.GetFrame(1))
+            Return False
         End Try
 
         Return True
