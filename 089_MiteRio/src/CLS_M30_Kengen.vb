@@ -388,13 +388,6 @@ Public Class CLS_M30_Kengen
         Try
             PO_ErrMsg = ""
 
-            ' Any nonzero lock result is returned as is, before a transaction is started.
-            lngTemp = Me.FncLockMyRec(PI_TanCd, PO_ErrMsg)
-            If lngTemp <> 0 Then
-                lngResult = lngTemp
-                Exit Try
-            End If
-
             '更新系SQL発行準備
             If PI_CanCommit = True Then
                 err = Me.m_Com01.BeginTrans()
@@ -403,6 +396,14 @@ Public Class CLS_M30_Kengen
                     Exit Try
                 End If
                 blnTran = True
+            End If
+
+            ' The lock is taken inside the transaction, so it holds until commit or rollback. Any
+            ' nonzero lock result is returned as is.
+            lngTemp = Me.FncLockMyRec(PI_TanCd, PO_ErrMsg)
+            If lngTemp <> 0 Then
+                lngResult = lngTemp
+                Exit Try
             End If
 
             ' False keeps FncDelete from committing on its own, so a failed insert below can still
