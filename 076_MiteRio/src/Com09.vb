@@ -154,7 +154,7 @@ Public Module Com09
         Dim WK_ctlParent As Control = Nothing
 
         Try
-            'RadioButtonで呼ばれた場合、同じ親コントロール内のコントロールはスルーする
+            'RadioButtonで呼ばれた場合、同じ親コントロール内のRadioButtonはスルーする
             Select Case TypeName(PI_Ctl)
                 ' TypeName matches the exact runtime class name, so a class derived from
                 ' RadioButton under any other name is handled like an ordinary control. Keeping
@@ -182,7 +182,8 @@ Public Module Com09
                     If (Not PI_TabStopOnly OrElse WK_nextCtl.TabStop) Then
                         'スルーすべきコントロールか調べる
                         If (WK_ctlParent Is Nothing OrElse WK_nextCtl.Parent Is Nothing _
-                            OrElse Not WK_nextCtl.Parent.Equals(WK_ctlParent)) Then
+                            OrElse Not WK_nextCtl.Parent.Equals(WK_ctlParent) _
+                            OrElse (TypeName(WK_nextCtl) <> "RadioButton" AndAlso TypeName(WK_nextCtl) <> "Ctl_ColorRadio")) Then
                             'RadioButtonの場合はチェックの有無を調べる
                             Select Case TypeName(WK_nextCtl)
                                 Case "RadioButton", "Ctl_ColorRadio"
