@@ -24,13 +24,14 @@ Public Class M29Tests
             "INSERT INTO M28_BUKA (KAISYA_CD, BUKA_CD, BUKA_NM, BUKA_RM, JIGYOU_CD, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, 'Z29', N'Ｚ部課', N'Ｚ部', '0001', 0, '9999', GETDATE(), GETDATE())",
             0, New SqlParameter("@kai", C_KAI))))
         Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
-            "INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, SIYO_KBN, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, 'Z291', N'担当一', N'担一', 'Z29', 1, 0, '9999', GETDATE(), GETDATE())",
+            "INSERT INTO M29_TANTO (KAISYA_CD, TAN_CD, TAN_NM, TAN_RM, BUKA_CD, PASS, MAIL, MAIL_ACCOUNT, SIYO_KBN, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, 'Z291', N'担当一', N'担一', 'Z29', 'pw291', N'z291@example.jp', N'z291acc', 1, 0, '9999', GETDATE(), GETDATE())",
             0, New SqlParameter("@kai", C_KAI))))
     End Sub
 
     Protected Overrides Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM M29_TANTO WHERE KAISYA_CD = @kai AND TAN_CD LIKE 'Z29%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M28_BUKA WHERE KAISYA_CD = @kai AND BUKA_CD = 'Z29'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM R11_URINYUKN WHERE KAISYA_CD = @kai AND JIGYOU_CD = 'Z29'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -158,7 +159,20 @@ Public Class M29Tests
             Dim hdr As String() = Enumerable.Range(1, ws.Dimension.End.Column).Select(Function(c) ws.Cells(1, c).Text).ToArray
             Dim r As Integer = Enumerable.Range(2, ws.Dimension.End.Row - 1).Single(Function(x) ws.Cells(x, Array.IndexOf(hdr, "担当者コード") + 1).Text = "Z291")
             Assert.Equal({"担当一", "Ｚ部"}, {ws.Cells(r, Array.IndexOf(hdr, "担当者名") + 1).Text, ws.Cells(r, Array.IndexOf(hdr, "部課") + 1).Text})
+            'メールの列にはパスワードでなくメールアドレスとアカウントが出る
+            Assert.Equal({"z291@example.jp", "z291acc"}, {ws.Cells(r, Array.IndexOf(hdr, "メールアドレス") + 1).Text, ws.Cells(r, Array.IndexOf(hdr, "メールアカウント") + 1).Text})
         End Using
+    End Sub
+
+    ''' <summary>得意先売上入金累計（R11_URINYUKN）にだけ使われている事業所は、削除できないと答える</summary>
+    <Fact>
+    Public Sub OfficeDeleteCheck_OfficeUsedOnlyInTheSalesAndReceiptTotals_IsRefused()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO R11_URINYUKN (KAISYA_CD, JIGYOU_CD, SEQSK_CD, TOKSK_CD, DEN_YMD, CNTER) VALUES (@kai, 'Z29', 'Z29', 'Z29', '20240101', 0)",
+            0, New SqlParameter("@kai", C_KAI))))
+        Dim msg As String = ""
+        Assert.Equal(-255, New OfficeRepository(FK01.gcnnMain).FncDeleteCheck("Z29", msg))
+        Assert.Contains("得意先売上入金累計", msg)
     End Sub
 
     ''' <summary>
