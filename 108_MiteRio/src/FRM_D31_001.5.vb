@@ -35,10 +35,10 @@ Partial Public Class FRM_D31_001
                     e.Handled = True
 
                     ' ヘッダーの外税額に 下部明細の 外税額を一括設定
-                    With New FRM_D31_005(m_Target.TAX_PROC_FL, m_Target.GENKAKE_FL)
+                    Using wForm As New FRM_D31_005(m_Target.TAX_PROC_FL, m_Target.GENKAKE_FL)
                         ' Cancelling the dialog leaves the current tax and total unchanged.
-                        If .ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
-                    End With
+                        If wForm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then Exit Sub
+                    End Using
 
                     ' 初期化のあとに加算セット
                     Me.txtZeiSum.Value = 0
