@@ -281,6 +281,7 @@ Partial Public Class FRM_D31_001
             ' WaitForExit blocks only the worker thread. The screen stays responsive until the
             ' child program ends.
             myProcess.WaitForExit()
+            myProcess.Dispose()
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
 
