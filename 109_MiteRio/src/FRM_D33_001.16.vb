@@ -341,6 +341,7 @@ Partial Public Class FRM_D33_001
             ' reads the pair IsEntryOk True with IsKickOk False as "registered but never started".
             m_BgKick_WithWait.IsKickOk = True
             p.WaitForExit()
+            p.Dispose()
             m_BgKick_WithWait.IsKickOk = False
             m_BgKick_WithWait.IsEntryOk = False
 
