@@ -461,6 +461,7 @@ EXIT_PROC:
             ' IsKickOk is True only while the started program is running.
             m_BgKick.IsKickOk = True
             p.WaitForExit()
+            p.Dispose()
             ' After a normal exit both flags are cleared. The completion handler then skips its
             ' PGID clear.
             m_BgKick.IsKickOk = False
