@@ -197,7 +197,7 @@ Partial Public Class FRM_D31_001
                     Dim wEnableKin    As Boolean = GetCellState_Editable(spd1_Main, wDan + m_SpdInfo.Fld(fldId.KIN).Dan,    m_SpdInfo.Fld(fldId.KIN).Retu)
 
                     '現場掛け区分チェック
-                    If m_DenkuSir(wDenkunIdx).GENKAKE_FL <> genmGenKakeFl.None AndAlso _
+                    If wDenkunIdx >= 0 AndAlso m_DenkuSir(wDenkunIdx).GENKAKE_FL <> genmGenKakeFl.None AndAlso _
                         m_DenkuSir(wDenkunIdx).GENKAKE_FL <> m_Target.GENKAKE_FL Then
                         ' A DENKU_CD whose GENKAKE_FL is not None must match the slip's
                         ' GENKAKE_FL.
