@@ -436,6 +436,10 @@ Partial Public Class FRM_D31_001
             ' Tells the dialog whether the own warehouse may be chosen.
             ZaikoArg.CanSelect = PI_CanSelect
             ZaikoArg.InitSel_SOUKO_CD = strDefSoukoCd
+            ' With no warehouse rows CalcAllZaiko returns 15 and leaves Meisai as Nothing.
+            If ZaikoArg.Meisai Is Nothing Then
+                ReDim ZaikoArg.Meisai(-1)
+            End If
 
             SansyoArg.HIN_CD = ZaikoArg.HIN_CD
             SansyoArg.HIN_NM1 = ZaikoArg.HIN_NM1
@@ -465,7 +469,7 @@ Partial Public Class FRM_D31_001
             ' If every warehouse was all zero, MeisaiCnt is -1 and this makes an empty array.
             ReDim SansyoArg.Meisai(MeisaiCnt)
 
-            If SansyoArg.Meisai.Count = 0 Then
+            If SansyoArg.Meisai.Count = 0 AndAlso ZaikoArg.Meisai.Count > 0 Then
                 ' With nothing to show, the first warehouse is still passed so the dialog has one
                 ' line.
                 ReDim SansyoArg.Meisai(0)
