@@ -479,6 +479,10 @@ Partial Public Class ProductionInputForm
             End If
             ZaikoArg.CanSelect = PI_CanSelect   '*** 選択可能/不可能
             ZaikoArg.InitSel_SOUKO_CD = I_SouCd
+            ' With no warehouse rows CalcAllZaiko returns 15 and leaves Meisai as Nothing.
+            If ZaikoArg.Meisai Is Nothing Then
+                ReDim ZaikoArg.Meisai(-1)
+            End If
 
             ViewArg.HIN_CD = ZaikoArg.HIN_CD
             ViewArg.HIN_NM1 = ZaikoArg.HIN_NM1
@@ -507,7 +511,7 @@ Partial Public Class ProductionInputForm
             Next
             '表示するデータがあればその配列数だけ確保
             ReDim ViewArg.Meisai(I_Cnt)
-            If ViewArg.Meisai.Count = 0 Then
+            If ViewArg.Meisai.Count = 0 AndAlso ZaikoArg.Meisai.Count > 0 Then
                 '全部ゼロのとき、1行目だけを表示する
                 ReDim ViewArg.Meisai(0)
                 ' The first warehouse is shown so the dialog still has one row.
