@@ -26,6 +26,10 @@ Partial Public Class ProductionInputForm
             '参照画面には呼出し時パラメータとして以下の３要素が必要
             wArg.CanSelect = PI_CanSelect                               '選択可/不可（戻り値を利用するかS/SR/ALしか使わない）
             wArg.InitSel_SOUKO_CD = PI_SoukoCd                          '初期選択する倉庫コード(前回選択)
+            ' With no warehouse rows CalcAllZaiko returns 15 and leaves Meisai as Nothing.
+            If wArg.Meisai Is Nothing Then
+                ReDim wArg.Meisai(-1)
+            End If
             wArg2.HIN_CD = wArg.HIN_CD
             wArg2.HIN_NM1 = wArg.HIN_NM1
             wArg2.Hin_JIGYOU_CD = wArg.Hin_JIGYOU_CD
@@ -55,7 +59,7 @@ Partial Public Class ProductionInputForm
             ' meisaiCnt holds the last index, not a count. With 3 non-zero rows it ends at 2 and
             ' the array gets 3 elements; with none it stays -1 and the array is empty.
             ReDim wArg2.Meisai(meisaiCnt)
-            If wArg2.Meisai.Count = 0 Then
+            If wArg2.Meisai.Count = 0 AndAlso wArg.Meisai.Count > 0 Then
                 ' When every row is all zero, the first row is still passed on, so the reference
                 ' screen always has one line to show.
                 ReDim wArg2.Meisai(0)
