@@ -107,6 +107,21 @@ Public Class D21Tests
         Assert.Contains("発注No[" & rows(0)("HTU_NO").ToString.Trim & "]で登録しました。", msgs)
     End Sub
 
+    ''' <summary>伝区 012（数量符号 -1・単価符号 1）の明細で数量 0 の数量（項目12）のエディタを開くと、負の値だけを受ける</summary>
+    <Fact>
+    Public Sub SurEditor_Denku012_TakesNegativeOnly()
+        AddMasters()
+        Using f As New FRM_D21_001()
+            StartOrder(f, Date.Today.AddDays(7), 0D)
+            Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+            Dim sh As SheetView = CType(f.GetType().GetProperty("spd1_Main", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SheetView)
+            SpdComm.SetCellValue_String(sh, info.Fld(29).Dan, info.Fld(29).Retu, "012")
+            Invoke(f, "ShowEditor", info.Fld(12).Dan, info.Fld(12).Retu, False, False)
+            Dim ed As Ctl_GcColorNum = CType(f.GetType().GetField("m_curEditor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Ctl_GcColorNum)
+            Assert.Equal(GrapeCity.Win.Editors.ValueSignControl.Negative, ed.ValueSign)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' 明細の受注No（項目22）で F4：受注明細検索（FRM_FK03_JYU_MEI）が明日付けの受注2件（992102 が先頭）を出し、全て展開で各受注の2行が出る。
     ''' 先頭の受注の1行目から下へ1行（2行目）移って F5 で選ぶと、その受注No・行No が明細に入り、F5 の更新で発注明細に受注の JDATA_NO・受注No・JMEI_SEQ が書かれる
