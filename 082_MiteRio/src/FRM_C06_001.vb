@@ -78,6 +78,7 @@ Public Class FRM_C06_001
     Dim m_curRow As Integer         'セルカーソル行
     Dim m_curCol As Integer         'セルカーソル列
     Dim m_curEditor As Control      '現在編集中のコントロール
+    Dim m_editorHiddenByScroll As Boolean = False 'スクロールで表示範囲外になり編集中コントロールを隠した場合true
     ''' <summary>
     ''' Set on MouseDown and cleared by Enter, EnterCell and LeaveCell. While it is set,
     ''' spdMaster_Enter leaves focus on the grid.
@@ -573,7 +574,7 @@ Public Class FRM_C06_001
             ' input row.
             If sht.RowCount <> 0 Then
                 '削除列
-                sht.Cells(0, enmCol.DelBtn, sht.RowCount - 1, enmCol.DelBtn).StyleName = "styDelBtn"
+                sht.Cells(0, enmCol.DelBtn, sht.RowCount - 1, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
 
                 'その他列
                 sht.Cells(0, enmCol.Cd, sht.RowCount - 1, sht.ColumnCount - 1).StyleName = C_STYLENAME_TEXT
@@ -772,7 +773,7 @@ Public Class FRM_C06_001
 
         ' Frozen columns do not scroll, so the editor moves only when it sits on a column at or
         ' after FrozenColumnCount, which is 6 in the designer.
-        If Me.m_curEditor IsNot Nothing AndAlso Me.m_curCol >= Me.spdMaster.ActiveSheet.FrozenColumnCount Then
+        If (Me.m_curEditor IsNot Nothing OrElse Me.m_editorHiddenByScroll) AndAlso Me.m_curCol >= Me.spdMaster.ActiveSheet.FrozenColumnCount Then
             ResizeEditor()
         End If
 
@@ -790,7 +791,7 @@ Public Class FRM_C06_001
 
         ' The same rule for rows: an editor on a frozen row does not move when the grid scrolls
         ' vertically.
-        If Me.m_curEditor IsNot Nothing AndAlso Me.m_curRow >= Me.spdMaster.ActiveSheet.FrozenRowCount Then
+        If (Me.m_curEditor IsNot Nothing OrElse Me.m_editorHiddenByScroll) AndAlso Me.m_curRow >= Me.spdMaster.ActiveSheet.FrozenRowCount Then
             ResizeEditor()
         End If
 
@@ -819,6 +820,7 @@ Public Class FRM_C06_001
 
             '編集中コントロール関連の変数をクリア
             Me.m_curEditor = Nothing
+            Me.m_editorHiddenByScroll = False
 
             'フォーカスの確保
             '実行しないと、コンボボックスを開いたままカーソルが移動した場合、閉じない
@@ -891,6 +893,7 @@ Public Class FRM_C06_001
         ' HideEditor then commits the input and drops the editor.
         If rctCell.Left <= 0 Or rctCell.Top <= 0 Then
             '非表示範囲にされた場合、隠す
+            If Me.m_curEditor IsNot Nothing Then Me.m_editorHiddenByScroll = True
             HideEditor()
             Exit Sub
         ElseIf Me.m_curEditor Is Nothing Then
@@ -1946,10 +1949,10 @@ Public Class FRM_C06_001
                     '更新対象が存在すれば処理実施
 
                     typDenkuRec.DENKU_CD = sht.Cells(intRow, enmCol.Cd).Text     '既存データの場合は既に値が設定されている
+                    typDenkuRec.DEN_BNR_CD = sht.Cells(intRow, enmCol.DenBnrCd).Text
                     If typDenkuRec.KousinSiji = MstDef.defKousin.Add Or _
                         typDenkuRec.KousinSiji = MstDef.defKousin.Upd Then
 
-                        typDenkuRec.DEN_BNR_CD = sht.Cells(intRow, enmCol.DenBnrCd).Text
                         typDenkuRec.DENKU_NM = sht.Cells(intRow, enmCol.Nm).Text
                         typDenkuRec.DENKU_RM = sht.Cells(intRow, enmCol.Rm).Text
                         typDenkuRec.ZEIDEN_FL = CType(sht.Cells(intRow, enmCol.ZeidenFl).Value, FKDef.genmZeidenFl)
@@ -2171,9 +2174,11 @@ Public Class FRM_C06_001
             Dim sf As StackFrame = st.GetFrame(0)
             strMsgTitle = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
         Finally
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Me.Ani_ProgressRev1.EndDsp()
+            If Not Me.bgWorkerHyoji.IsBusy Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Me.Ani_ProgressRev1.EndDsp()
+            End If
             If strMsgTitle <> "" Then
                 MessageBox.Show(strMsgTitle, "伝区登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
