@@ -666,10 +666,10 @@ Partial Public Class FRM_D16_001
                                 .KesiRui = .OtherKesiKin + .KonKesiKin
                             End If
                             m_Total.KonMikesiKin -= .KonKesiKin
-                            sum += .KesiKbn
                             .UriKesi(.NykHitIdx_in_UriKesi).KESI_KIN = .KonKesiKin
                             .HenkoFlg = .UriKesi(.NykHitIdx_in_UriKesi).KESI_KIN <> .UriKesi(.NykHitIdx_in_UriKesi).KESI_KIN_Old
                         End If
+                        sum += .KesiKbn
                     End With
                     .KonKesiKin += .UriBd(iBd).KonKesiKin
                     .KesiRui += .UriBd(iBd).KesiRui
