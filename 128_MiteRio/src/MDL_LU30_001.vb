@@ -1016,6 +1016,7 @@ Module MDL_LU30_001
             ' balances are zero. Such a customer with any balance or movement stays on the list.
             w_sql.AppendLine("DELETE FROM WLU30_URIKAKE_2 ")
             w_sql.AppendLine("WHERE ")
+            w_sql.AppendLine(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD ='" & gstrKaiCd & "' AND ")
             w_sql.AppendLine(" TOKSK_CD IN ( ")
             w_sql.AppendLine(" SELECT WK.TOKSK_CD FROM ")
             w_sql.AppendLine(" WLU30_URIKAKE_2 AS WK ")
