@@ -1010,6 +1010,7 @@ Module PayableBalanceReport
             SQL.Length = 0
             SQL.Append("DELETE FROM WLS30_KAIKAKE_2 ")
             SQL.Append("WHERE ")
+            SQL.Append(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD ='" & gstrKaiCd & "' AND ")
             SQL.Append(" SIRSK_CD IN ( ")
             SQL.Append(" SELECT WK.SIRSK_CD FROM ")
             SQL.Append(" WLS30_KAIKAKE_2 AS WK ")
