@@ -380,6 +380,7 @@ Module PaymentSchedule
         strSql.AppendLine(" , 0 AS ADD_SIHA_DEN ")
 
         strSql.AppendLine(" ,SK.GAIKOKU_FL AS GAIKOKU_FL ")                                                     'ADD 2020/06/04
+        strSql.AppendLine(" ,YOT.SIHSK_CD AS KEY_SIHSK_CD ")
 
         strSql.AppendLine("FROM ")
         strSql.AppendLine(" R23_KESAI_YOTEI AS YOT ")
@@ -538,19 +539,19 @@ Module PaymentSchedule
             strSql.AppendLine("WHERE ")
             With m_Joken
                 If .YoteiYmdFr <> "" Then
-                    m_JokenSql.Append(" D81.DEN_YMD >= '" & .YoteiYmdFr & "' AND")
+                    strSql.Append(" D81.DEN_YMD >= '" & .YoteiYmdFr & "' AND")
                 End If
 
                 If .YoteiYmdTo <> "" Then
-                    m_JokenSql.Append(" D81.DEN_YMD <= '" & .YoteiYmdTo & "' AND")
+                    strSql.Append(" D81.DEN_YMD <= '" & .YoteiYmdTo & "' AND")
                 End If
 
                 If .SihskCdFr <> "" Then
-                    m_JokenSql.Append(" D81.SIHSK_CD >= '" & .SihskCdFr & "' AND")
+                    strSql.Append(" D81.SIHSK_CD >= '" & Com06_ForSql(.SihskCdFr, False) & "' AND")
                 End If
 
                 If .SihskCdTo <> "" Then
-                    m_JokenSql.Append(" D81.SIHSK_CD <= '" & .SihskCdTo & "' AND")
+                    strSql.Append(" D81.SIHSK_CD <= '" & Com06_ForSql(.SihskCdTo, False) & "' AND")
                 End If
 
                 If .SimeYmdFr <> "" Then
@@ -562,41 +563,41 @@ Module PaymentSchedule
                 End If
 
                 If .SirBnrCd1 <> "" Then
-                    m_JokenSql.Append(" M42.SIRSK_BNR_CD1 = '" & .SirBnrCd1 & "' AND")
+                    strSql.Append(" M42.SIRSK_BNR_CD1 = '" & Com06_ForSql(.SirBnrCd1, False) & "' AND")
                 End If
 
                 If .SirTanCd <> "" Then
-                    m_JokenSql.Append(" M42.EIG_TNT_CD = '" & .SirTanCd & "' AND")
+                    strSql.Append(" M42.EIG_TNT_CD = '" & Com06_ForSql(.SirTanCd, False) & "' AND")
                 End If
 
                 '======================================================
                 'ラベル「仕入先属性」
                 If .SirskKbn1 <> "" Then
-                    m_JokenSql.Append(" M42.SIRSK_KBN1 = '" & .SirskKbn1 & "' AND")
+                    strSql.Append(" M42.SIRSK_KBN1 = '" & Com06_ForSql(.SirskKbn1, False) & "' AND")
                 End If
                 If .SirskKbn2 <> "" Then
-                    m_JokenSql.Append(" M42.SIRSK_KBN2 = '" & .SirskKbn2 & "' AND")
+                    strSql.Append(" M42.SIRSK_KBN2 = '" & Com06_ForSql(.SirskKbn2, False) & "' AND")
                 End If
                 If .SirskKbn3 <> "" Then
-                    m_JokenSql.Append(" M42.SIRSK_KBN3 = '" & .SirskKbn3 & "' AND")
+                    strSql.Append(" M42.SIRSK_KBN3 = '" & Com06_ForSql(.SirskKbn3, False) & "' AND")
                 End If
                 If .SirskKbn4 <> "" Then
-                    m_JokenSql.Append(" M42.SIRSK_KBN4 = '" & .SirskKbn4 & "' AND")
+                    strSql.Append(" M42.SIRSK_KBN4 = '" & Com06_ForSql(.SirskKbn4, False) & "' AND")
                 End If
                 If .SirskKbn5 <> "" Then
-                    m_JokenSql.Append(" M42.SIRSK_KBN5 = '" & .SirskKbn5 & "' AND")
+                    strSql.Append(" M42.SIRSK_KBN5 = '" & Com06_ForSql(.SirskKbn5, False) & "' AND")
                 End If
                 '======================================================
 
                 '//ADD 2019/01/16 STAT ----------
                 If .SirJigyouCd <> "" Then
-                    m_JokenSql.Append(" M42.JIGYOU_CD = '" & .SirJigyouCd & "' AND")
+                    strSql.Append(" M42.JIGYOU_CD = '" & Com06_ForSql(.SirJigyouCd, False) & "' AND")
                 End If
                 '//ADD 2019/01/16 END ----------
 
 
             End With
-            strSql.AppendLine("D81.KAISYA_CD = '" & gstrKaiCd & "' ")
+            strSql.AppendLine(" D81.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             strSql.AppendLine(" GROUP BY D81.DEN_YMD, D81.SIHSK_CD, M42.SIRSK_RM ")          'CHG 2019/09/19
 
@@ -657,7 +658,7 @@ Module PaymentSchedule
 
                     End If
 
-                    Dim strKensakuKey As String = table2.Rows(i).Item("SIHSK_CD").ToString
+                    Dim strKensakuKey As String = table2.Rows(i).Item("KEY_SIHSK_CD").ToString
 
                     '支払処理（締め処理）をしない発注先の場合(判定しない)
                     If gunySIHAKYOKA_KBN = 0 AndAlso
@@ -672,7 +673,7 @@ Module PaymentSchedule
                         typSimeYmdChkArgs.SIME_YMD(1) = gusrFK02_Sihsk.SIME_YMD1.ToString.PadLeft(2, "0"c)
                         typSimeYmdChkArgs.KAISYU_CD(1) = gusrFK02_Sihsk.KAISYU_CD1.Trim
                         typSimeYmdChkArgs.SIME_YMD(2) = gusrFK02_Sihsk.SIME_YMD2.ToString.PadLeft(2, "0"c)
-                        typSimeYmdChkArgs.KAISYU_CD(2) = gusrFK02_Sihsk.KAISYU_CD3.Trim
+                        typSimeYmdChkArgs.KAISYU_CD(2) = gusrFK02_Sihsk.KAISYU_CD2.Trim
                         typSimeYmdChkArgs.SIME_YMD(3) = gusrFK02_Sihsk.SIME_YMD3.ToString.PadLeft(2, "0"c)
                         typSimeYmdChkArgs.KAISYU_CD(3) = gusrFK02_Sihsk.KAISYU_CD3.Trim
 
