@@ -754,6 +754,7 @@ PROC_EXIT:
                         '各カラム
                         .Cells(rowIndex, enmCol.KaisyuYmd1).Text = tblCur.Rows(wI)("KAISYU_YMD1").ToString
                         .Cells(rowIndex, enmCol.SihskCd).Text = tblCur.Rows(wI)("SIHSK_CD").ToString
+                        .Cells(rowIndex, enmCol.SihskCd).Tag = tblCur.Rows(wI)("KEY_SIHSK_CD").ToString
                         .Cells(rowIndex, enmCol.SihskRm).Text = tblCur.Rows(wI)("SIHSK_RM").ToString
                         .Cells(rowIndex, enmCol.KaisyuYmd2).Text = tblCur.Rows(wI)("KAISYU_YMD2").ToString
                         '支払伝票の対象かどうか  「済」or空ならチェックボックス　それ以外が入っていればテキスト
@@ -1734,7 +1735,7 @@ PROC_EXIT:
                             End If
 
                             '支払先マスタ読込
-                            FK02.FK02_Search_Sihsk(.Cells(j, enmCol.SihskCd).Text.Trim, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
+                            FK02.FK02_Search_Sihsk(CStr(.Cells(j, enmCol.SihskCd).Tag).Trim, False, FK02.FK02Siyokbn.SiyoAll, "", 0, 0)
 
                             '取引先がマスタ画面で使用不可にした場合　（2013-09-08）
                             If FK02.gusrFK02_Sihsk.SIYO_KBN = FKDef.genmSiyoKbn.SiyoOff Then
@@ -1760,7 +1761,7 @@ PROC_EXIT:
                                 chkArgs.SIME_YMD(1) = FK02.gusrFK02_Sihsk.SIME_YMD1.ToString.PadLeft(2, "0"c)
                                 chkArgs.KAISYU_CD(1) = FK02.gusrFK02_Sihsk.KAISYU_CD1.Trim
                                 chkArgs.SIME_YMD(2) = FK02.gusrFK02_Sihsk.SIME_YMD2.ToString.PadLeft(2, "0"c)
-                                chkArgs.KAISYU_CD(2) = FK02.gusrFK02_Sihsk.KAISYU_CD3.Trim
+                                chkArgs.KAISYU_CD(2) = FK02.gusrFK02_Sihsk.KAISYU_CD2.Trim
                                 chkArgs.SIME_YMD(3) = FK02.gusrFK02_Sihsk.SIME_YMD3.ToString.PadLeft(2, "0"c)
                                 chkArgs.KAISYU_CD(3) = FK02.gusrFK02_Sihsk.KAISYU_CD3.Trim
 
@@ -1797,7 +1798,7 @@ PROC_EXIT:
                             ''データ(仮の集計データ)
                             Dim tmpData As New PaymentSlipGenerator.SihaDenInfo
                             tmpData.Initialize()
-                            tmpData.PayeeCode = .Cells(j, enmCol.SihskCd).Text.Trim
+                            tmpData.PayeeCode = CStr(.Cells(j, enmCol.SihskCd).Tag).Trim
                             tmpData.CollectionDate = chgYmd
                             '処理中スプレッド内の対象データ
                             tmpData.Furikomi = CDec(.Cells(j, enmCol.Furikomi).Value)
