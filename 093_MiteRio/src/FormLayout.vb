@@ -38,13 +38,13 @@ Module FormLayout
     '================================================================
     Public Sub COM09_LocateForm(ByRef PI_Form As Form, PI_PosH As Com09_PosH, PI_PosV As Com09_PosV)
 
-        ' Places PI_Form at an edge or the centre of the working area of Screen.AllScreens(0),
+        ' Places PI_Form at an edge or the centre of the working area of the primary screen,
         ' taking (0, 0) as the origin.
         Dim scrns As Screen()
         Dim strErrMsg As String = ""
 
         Try
-            scrns = Screen.AllScreens
+            scrns = {Screen.PrimaryScreen}
 
             'プライマリモニタの左上隅が(0, 0)
 
