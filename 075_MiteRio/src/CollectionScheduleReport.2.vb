@@ -239,6 +239,7 @@ Partial Module CollectionScheduleReport
                     strNYUSIME_Sql = strNYUSIME_Sql & " DISTINCT YOT.SIME_YMD,YOT.SEQSK_CD  "
                     strNYUSIME_Sql = strNYUSIME_Sql & " FROM R13_KAISYU_YOTEI AS YOT "
                     strNYUSIME_Sql = strNYUSIME_Sql & " WHERE YOT.SEQSK_CD='" & CStr(TokSiteTbl.Rows(i).Item("SEQSK_CD")).Trim.Replace("'", "''") & "'"
+                    strNYUSIME_Sql = strNYUSIME_Sql & " AND YOT.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
                     strNYUSIME_Sql = strNYUSIME_Sql & " AND SIME_YMD <= '" & Replace(m_Joken.ZenYoteiMatu, "'", "''") & "') AS SIME ON SIME.SEQSK_CD = D71_NYUKN_HD.SEQSK_CD "
                     '回収予定略
 
@@ -311,6 +312,7 @@ Partial Module CollectionScheduleReport
                         strNYUSIMEGO_Sql = strNYUSIMEGO_Sql & " DISTINCT YOT.SIME_YMD,YOT.SEQSK_CD  "
                         strNYUSIMEGO_Sql = strNYUSIMEGO_Sql & " FROM R13_KAISYU_YOTEI AS YOT "
                         strNYUSIMEGO_Sql = strNYUSIMEGO_Sql & " WHERE YOT.SEQSK_CD='" & CStr(TokSiteTbl.Rows(i).Item("SEQSK_CD")).Trim.Replace("'", "''") & "'"
+                        strNYUSIMEGO_Sql = strNYUSIMEGO_Sql & " AND YOT.KAISYA_CD = '" & Replace(gstrKaiCd, "'", "''") & "' "
                         strNYUSIMEGO_Sql = strNYUSIMEGO_Sql & " AND SIME_YMD <= '" & Replace(m_Joken.ZenYoteiMatu, "'", "''") & "') AS SIME ON SIME.SEQSK_CD = D71_2.SEQSK_CD "
                         '回収予定略
 
