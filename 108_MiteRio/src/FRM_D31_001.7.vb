@@ -328,7 +328,7 @@ Partial Public Class FRM_D31_001
 
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim(), strTki, m_Target.TUKA_CD, curTanG, retGTanka) = 0 Then
                                 curTanG = Math.Abs(curTanG) * m_DenkuSir(intDnki).TANKA_FUGO
-                                If txtEditorNum.Value.Value <> curTanG Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanG Then
                                     txtEditorNum.Value = curTanG
                                     txtEditorNum.Modified = True
                                     Call CellUpdateFromEditor(Nothing)
@@ -351,7 +351,7 @@ Partial Public Class FRM_D31_001
                             ' ShowSansyo receives the initial "P".
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim(), strTki, m_Target.TUKA_CD, curTanG, retGTanka) = 0 Then
                                 curTanG = Math.Abs(curTanG) * m_DenkuSir(intDnki).TANKA_FUGO
-                                If txtEditorNum.Value.Value <> curTanG Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanG Then
                                     txtEditorNum.Value = curTanG
                                     txtEditorNum.Modified = True
                                     Call CellUpdateFromEditor(Nothing)
