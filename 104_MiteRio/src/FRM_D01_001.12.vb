@@ -333,8 +333,10 @@ Partial Public Class FRM_D01_001
                         ' A DropDownList supplies the selected item's Tag as the code and its text
                         ' as the display name. Other styles supply free text.
                         If DirectCast(m_curEditor, Ctl_GcColorCombo).DropDownStyle = ComboBoxStyle.DropDownList Then
-                            selectValue = CStr(.SelectedItem.Tag)
-                            dnDisplay = .SelectedItem.Text
+                            If .SelectedIndex >= 0 Then
+                                selectValue = CStr(.SelectedItem.Tag)
+                                dnDisplay = .SelectedItem.Text
+                            End If
                         Else
 
                             TextValue = Trim(.Text)
