@@ -105,8 +105,10 @@ Partial Public Class FRM_D11_001
                         ' carries the name. An editable combo is read as plain text instead.
                         If .DropDownStyle = ComboBoxStyle.DropDownList Then
                             w_JNum = .SelectedIndex
-                            w_StrHA = CStr(.SelectedItem.Tag)
-                            w_JMeisaiSeq = .SelectedItem.Text
+                            If w_JNum >= 0 Then
+                                w_StrHA = CStr(.SelectedItem.Tag)
+                                w_JMeisaiSeq = .SelectedItem.Text
+                            End If
                         Else
                             wStrWork = Trim(.Text)
                         End If
