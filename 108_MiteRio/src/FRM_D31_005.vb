@@ -1380,8 +1380,10 @@ Public Class FRM_D31_005
                         blnModifyFlg = .Modified
                         If .DropDownStyle = ComboBoxStyle.DropDownList Then
                             Dim intIDX As Integer = .SelectedIndex
-                            Dim str1 As String = CStr(.SelectedItem.Tag)
-                            Dim str2 As String = .SelectedItem.Text
+                            If intIDX >= 0 Then
+                                Dim str1 As String = CStr(.SelectedItem.Tag)
+                                Dim str2 As String = .SelectedItem.Text
+                            End If
                         Else
                             Trim(.Text)
                         End If
