@@ -369,8 +369,10 @@ Partial Public Class DepositEntryForm
                         ' item text as the name. Other styles yield only the trimmed text.
                         If .DropDownStyle = ComboBoxStyle.DropDownList Then
                             nCboIdx = .SelectedIndex
-                            sCboDanCd = CStr(.SelectedItem.Tag)
-                            sCboDanNm = .SelectedItem.Text
+                            If nCboIdx >= 0 Then
+                                sCboDanCd = CStr(.SelectedItem.Tag)
+                                sCboDanNm = .SelectedItem.Text
+                            End If
                         Else
                             sText = Trim(.Text)
                         End If
