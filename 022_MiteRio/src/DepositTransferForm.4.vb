@@ -143,10 +143,10 @@ Partial Public Class DepositTransferForm
                             blnValueChanged = .Modified
                             If .DropDownStyle = ComboBoxStyle.DropDownList Then
                                 intCmbIdx = .SelectedIndex
-                                ' This needs an item to be selected. With none, SelectedItem is
-                                ' Nothing and the Catch reports the error.
-                                strCmbCode = CStr(.SelectedItem.Tag)
-                                strFldDBData = .SelectedItem.Text
+                                If intCmbIdx >= 0 Then
+                                    strCmbCode = CStr(.SelectedItem.Tag)
+                                    strFldDBData = .SelectedItem.Text
+                                End If
                             Else
                                 strFldDBData = Trim(.Text)
                             End If
