@@ -80,13 +80,15 @@ Partial Public Class ProductionInputForm
                     With CType(m_curEditor, Ctl_GcColorCombo)
                         bModified = .Modified
                         ' In list style the code comes from SelectedItem.Tag and the name from its
-                        ' Text. Only case 1 uses them, and a selected item is required.
+                        ' Text. Only case 1 uses them.
                         If .DropDownStyle = ComboBoxStyle.DropDownList Then
                             'コンボ：リスト形式の場合
                             '.SelectedItem.Tagに入っている項目コードをとってくる
                             '.SelectedItem.TextにはName入ってる
-                            strHinbanCd = CStr(.SelectedItem.Tag)   'ここに入れるのはCode
-                            strHinbanNm = .SelectedItem.Text
+                            If .SelectedIndex >= 0 Then
+                                strHinbanCd = CStr(.SelectedItem.Tag)   'ここに入れるのはCode
+                                strHinbanNm = .SelectedItem.Text
+                            End If
                         Else
                             '通常コンボ(DropDown)
                             strText = Trim(.Text)
