@@ -345,8 +345,7 @@ Partial Public Class ProductionInputForm
                     Dim IdxLot As Integer = -1
 
                     ' The first lot with a matching LOT_RENBAN wins. With no match IdxLot stays
-                    ' -1, the index below throws, and the Catch shows the error before any cell is
-                    ' written.
+                    ' -1 and the cost price is 0.
                     For i As Integer = 0 To arg.LotLst.Count - 1
                         If arg.LotLst(i).LOT_RENBAN = LotReNbn Then
                             IdxLot = i
@@ -354,7 +353,9 @@ Partial Public Class ProductionInputForm
                         End If
                     Next
 
-                    If TanTani_CD = "K" Then
+                    If IdxLot = -1 Then
+                        Zaiko_Tank = 0
+                    ElseIf TanTani_CD = "K" Then
                         Zaiko_Tank = arg.LotLst(IdxLot).LOT_GENTANKA_JYU
                     Else
                         Zaiko_Tank = arg.LotLst(IdxLot).LOT_GENTANKA
