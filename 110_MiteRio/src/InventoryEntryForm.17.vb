@@ -502,7 +502,9 @@ Partial Public Class InventoryEntryForm
                         End If
                     Next
 
-                    If strTanniKbn = "K" Then
+                    If index_lot = -1 Then
+                        ' A lot no longer in the list keeps the row's unit price.
+                    ElseIf strTanniKbn = "K" Then
                         decTnk = zaiukoArg.LotLst.Item(index_lot).LOT_GENTANKA_JYU
                     Else
                         decTnk = zaiukoArg.LotLst.Item(index_lot).LOT_GENTANKA
