@@ -413,6 +413,7 @@ Partial Public Class FRM_D31_001
 
                 If wrRtn <> 15 Then
                     MessageBox.Show(wrErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    wrErrMsg = ""
                 End If
             End If
 
