@@ -633,6 +633,7 @@ Partial Public Class ProductionInputForm
                 ' message.
                 If iRet <> 15 Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    strErrMsg = ""
                 End If
             End If
 
