@@ -407,6 +407,7 @@ Partial Public Class InventoryEntryForm
 
                     If r <> 15 Then
                         MessageBox.Show(MsgText, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MsgText = ""
                     End If
             End Select
 
