@@ -602,6 +602,7 @@ Partial Public Class FRM_D33_001
                 ' shows strErrMsg here.
                 If iRtn <> 15 Then
                     MessageBox.Show(strErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    strErrMsg = ""
                 End If
             End If
 
