@@ -137,15 +137,16 @@ Partial Public Class FRM_D31_001
                 wrUploadData.TorihikiskCd = m_SirNew.SIRSK_CD
                 wrUploadData.TorihikiskNm1 = m_Sirsk.NM1
                 wrUploadData.TorihikiskNm2 = m_Sirsk.NM2
-                wrUploadData.FilePath = lblFilePath.Text.Trim
+                wrUploadData.FilePath = CStr(Me.Invoke(New Func(Of String)(Function() lblFilePath.Text.Trim())))
                 wrUploadData.PgId = MDL_FK30_WebReport.m_PgTableInfo.PG_ID
                 wrUploadData.PgNm = MDL_FK30_WebReport.m_PgTableInfo.PG_NM
                 wrUploadData.Inpman = FK01.gstrInpMan
+                Dim bDenchoUpload As Boolean = CBool(Me.Invoke(New Func(Of Boolean)(Function() chkDenchoUpload.Checked)))
 
                 Select Case m_BgKousin.TaskType
                     Case bgKousinType.DataInsert
                         'チェックが入っていたらAzureアップロード
-                        If chkDenchoUpload.Checked Then
+                        If bDenchoUpload Then
                             With m_SirNew
                                 ' The ledger total counts only rows not marked for deletion. For
                                 ' example, live rows of 1000+100 and 500+0 plus one deleted row
@@ -162,10 +163,10 @@ Partial Public Class FRM_D31_001
                     Case bgKousinType.DataUpdate
                         'チェックが入っていなかったら削除実行
                         '※項目Changeで編集中にチェックを外しても呼ばれるので要注意
-                        If (m_WRFileChangeFl AndAlso chkDenchoUpload.Checked = False) OrElse m_WRFileClearFl = True Then
+                        If (m_WRFileChangeFl AndAlso bDenchoUpload = False) OrElse m_WRFileClearFl = True Then
                             MDL_FK30_WebReport.SubWRUpdateDencho(wrUploadData, False, nAfterMsg)
                             'チェックが入っていたらAzureアップロード
-                        ElseIf chkDenchoUpload.Checked Then
+                        ElseIf bDenchoUpload Then
                             With m_SirNew
                                 For i As Integer = 0 To .Bd.Count - 1
                                     If .Bd(i).KousinSiji <> CLS_D31_Sir.enmKouSiji.Del AndAlso
@@ -182,14 +183,16 @@ Partial Public Class FRM_D31_001
                 End Select
                 ' nAfterMsg is filled by reference and stays 0 when nothing was done, which shows
                 ' no message.
-                Select Case nAfterMsg
-                    Case 1
-                        MessageBox.Show("電子帳簿をアップロードしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Case 2
-                        MessageBox.Show("公開済みの電子帳簿を無効にしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    Case 3
-                        MessageBox.Show("電子帳簿を削除しました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                End Select
+                Me.Invoke(New Action(Sub()
+                                         Select Case nAfterMsg
+                                             Case 1
+                                                 MessageBox.Show(Me, "電子帳簿をアップロードしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                             Case 2
+                                                 MessageBox.Show(Me, "公開済みの電子帳簿を無効にしました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                             Case 3
+                                                 MessageBox.Show(Me, "電子帳簿を削除しました", C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                         End Select
+                                     End Sub))
             End If
         End If
 
