@@ -194,16 +194,17 @@ Partial Public Class FRM_D81_001
                     uWRUp.TorihikiskCd = m_ShaNew.SIRSK_CD
                     uWRUp.TorihikiskNm1 = m_Sirsk.NM1
                     uWRUp.TorihikiskNm2 = m_Sirsk.NM2
-                    uWRUp.FilePath = lblFilePath.Text.Trim
+                    uWRUp.FilePath = CStr(Me.Invoke(New Func(Of String)(Function() lblFilePath.Text.Trim())))
                     uWRUp.PgId = MDL_FK30_WebReport.m_PgTableInfo.PG_ID
                     uWRUp.PgNm = MDL_FK30_WebReport.m_PgTableInfo.PG_NM
                     uWRUp.Inpman = FK01.gstrInpMan
+                    Dim bDenchoUpload As Boolean = CBool(Me.Invoke(New Func(Of Boolean)(Function() chkDenchoUpload.Checked)))
 
                     Select Case m_BgKousin.TaskType
 
                         Case bgKousinType.DataInsert, bgKousinType.DataInsert_DoujiSousai
 
-                            If chkDenchoUpload.Checked Then
+                            If bDenchoUpload Then
                                 With m_ShaNew
                                     For i = 0 To .Bd.Count - 1
                                         With .Bd(i)
@@ -234,11 +235,11 @@ Partial Public Class FRM_D81_001
                             ' checked box uploads again with the recomputed total. With neither,
                             ' iRet stays 0 and no message appears.
                             If (m_WRFileChangeFl = True AndAlso
-                                chkDenchoUpload.Checked = False) _
+                                bDenchoUpload = False) _
                                 OrElse m_WRFileClearFl Then
                                 MDL_FK30_WebReport.SubWRUpdateDencho(uWRUp, False, iRet)
 
-                            ElseIf chkDenchoUpload.Checked Then
+                            ElseIf bDenchoUpload Then
                                 With m_ShaNew
                                     For i = 0 To .Bd.Count - 1
                                         With .Bd(i)
@@ -263,26 +264,29 @@ Partial Public Class FRM_D81_001
                     End Select
 
                     ' 1, 2 and 3 each get their own message; 0 or any other value shows nothing.
-                    Select Case iRet
-                        Case 1
-                            MessageBox.Show("電子帳簿をアップロードしました",
-                                            C_GAMEN_NAME,
-                                            MessageBoxButtons.OK,
-                                            MessageBoxIcon.Exclamation)
-                        Case 2
-                            MessageBox.Show("公開済みの電子帳簿を無効にしました",
-                                            C_GAMEN_NAME,
-                                            MessageBoxButtons.OK,
-                                            MessageBoxIcon.Exclamation)
-                        Case 3
-                            MessageBox.Show("電子帳簿を削除しました",
-                                            C_GAMEN_NAME,
-                                            MessageBoxButtons.OK,
-                                            MessageBoxIcon.Exclamation)
-                        Case Else
-                            '処理なし
+                    Me.Invoke(New Action(
+                        Sub()
+                            Select Case iRet
+                                Case 1
+                                    MessageBox.Show(Me, "電子帳簿をアップロードしました",
+                                                    C_GAMEN_NAME,
+                                                    MessageBoxButtons.OK,
+                                                    MessageBoxIcon.Exclamation)
+                                Case 2
+                                    MessageBox.Show(Me, "公開済みの電子帳簿を無効にしました",
+                                                    C_GAMEN_NAME,
+                                                    MessageBoxButtons.OK,
+                                                    MessageBoxIcon.Exclamation)
+                                Case 3
+                                    MessageBox.Show(Me, "電子帳簿を削除しました",
+                                                    C_GAMEN_NAME,
+                                                    MessageBoxButtons.OK,
+                                                    MessageBoxIcon.Exclamation)
+                                Case Else
+                                    '処理なし
 
-                    End Select
+                            End Select
+                        End Sub))
 
                 End If
 
