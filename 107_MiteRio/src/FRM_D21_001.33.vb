@@ -528,14 +528,15 @@ Partial Public Class FRM_D21_001
                 wTDWEB_REPORT.TorihikiskCd = m_HtuNew.SIRSK_CD
                 wTDWEB_REPORT.TorihikiskNm1 = m_Sirsk.NM1
                 wTDWEB_REPORT.TorihikiskNm2 = m_Sirsk.NM2
-                wTDWEB_REPORT.FilePath = lblFilePath.Text.Trim
+                wTDWEB_REPORT.FilePath = CStr(Me.Invoke(New Func(Of String)(Function() lblFilePath.Text.Trim())))
                 '2021/3/9 pg_id,pg_nmの取得元をtbl_Pg_infoテーマから取得するよう変更
                 wTDWEB_REPORT.PgId = m_PgTableInfo.PG_ID
                 wTDWEB_REPORT.PgNm = m_PgTableInfo.PG_NM
                 wTDWEB_REPORT.Inpman = gstrInpMan
+                Dim bDenchoUpload As Boolean = CBool(Me.Invoke(New Func(Of Boolean)(Function() chkDenchoUpload.Checked)))
                 Select Case m_BgKousin.TaskType
                     Case bgKousinType.DataInsert, bgKousinType.DataInsert_JyuDoujiHtu
-                        If chkDenchoUpload.Checked Then
+                        If bDenchoUpload Then
                             With m_HtuNew
                                 For Idx As Integer = 0 To .Bd.Count - 1
 
@@ -554,12 +555,12 @@ Partial Public Class FRM_D21_001
                     Case bgKousinType.DataUpdate
                         ' Changing the file with upload unticked, or clearing the file, voids the
                         ' record. Otherwise the record is uploaded only when upload is ticked.
-                        If (m_WRFileChangeFl = True AndAlso chkDenchoUpload.Checked = False) OrElse
+                        If (m_WRFileChangeFl = True AndAlso bDenchoUpload = False) OrElse
                             m_WRFileClearFl = True Then
                             SubWRUpdateDencho(wTDWEB_REPORT, False, Ret)
 
                         Else
-                            If chkDenchoUpload.Checked Then
+                            If bDenchoUpload Then
                                 With m_HtuNew
                                     For Idx As Integer = 0 To .Bd.Count - 1
 
@@ -578,23 +579,26 @@ Partial Public Class FRM_D21_001
                         SubWRUpdateDencho(wTDWEB_REPORT, False, Ret)
                 End Select
                 ' A Ret of 0 shows no message.
-                Select Case Ret
-                    Case 1
-                        System.Windows.Forms.MessageBox.Show("電子帳簿をアップロードしました",
-                                         C_GAMEN_NAME,
-                                         System.Windows.Forms.MessageBoxButtons.OK,
-                                         System.Windows.Forms.MessageBoxIcon.Exclamation)
-                    Case 2
-                        System.Windows.Forms.MessageBox.Show("公開済みの電子帳簿を無効にしました",
-                                         C_GAMEN_NAME,
-                                         System.Windows.Forms.MessageBoxButtons.OK,
-                                         System.Windows.Forms.MessageBoxIcon.Exclamation)
-                    Case 3
-                        System.Windows.Forms.MessageBox.Show("電子帳簿を削除しました",
-                                         C_GAMEN_NAME,
-                                         System.Windows.Forms.MessageBoxButtons.OK,
-                                         System.Windows.Forms.MessageBoxIcon.Exclamation)
-                End Select
+                Me.Invoke(New Action(
+                    Sub()
+                        Select Case Ret
+                            Case 1
+                                System.Windows.Forms.MessageBox.Show(Me, "電子帳簿をアップロードしました",
+                                                 C_GAMEN_NAME,
+                                                 System.Windows.Forms.MessageBoxButtons.OK,
+                                                 System.Windows.Forms.MessageBoxIcon.Exclamation)
+                            Case 2
+                                System.Windows.Forms.MessageBox.Show(Me, "公開済みの電子帳簿を無効にしました",
+                                                 C_GAMEN_NAME,
+                                                 System.Windows.Forms.MessageBoxButtons.OK,
+                                                 System.Windows.Forms.MessageBoxIcon.Exclamation)
+                            Case 3
+                                System.Windows.Forms.MessageBox.Show(Me, "電子帳簿を削除しました",
+                                                 C_GAMEN_NAME,
+                                                 System.Windows.Forms.MessageBoxButtons.OK,
+                                                 System.Windows.Forms.MessageBoxIcon.Exclamation)
+                        End Select
+                    End Sub))
             End If
         End If
     End Sub
