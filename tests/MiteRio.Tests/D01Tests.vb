@@ -83,8 +83,8 @@ Public Class D01Tests
         Invoke(f, "txtTanCd_Validating", tan, New CancelEventArgs())
     End Sub
 
-    ''' <summary>画面で新規の見積（商品 5 個 × 1000 円）を入れて F5：出たメッセージ</summary>
-    Private Function SaveNewQuotation() As List(Of String)
+    ''' <summary>画面で新規の見積（商品 5 個 × 1000 円、PI_Nebiki が 0 でなければ値引き欄にその額）を入れて F5：出たメッセージ</summary>
+    Private Function SaveNewQuotation(Optional ByVal PI_Nebiki As Decimal = 0D) As List(Of String)
         Using f As New FRM_D01_001()
             StartNewQuotation(f)
             '明細の見出しは見積の項目（数量・単価の列）
@@ -95,6 +95,12 @@ Public Class D01Tests
             EnterCell(f, 4, C_HIN)
             EnterCell(f, 11, 5D)
             EnterCell(f, 19, 1000D)
+            If PI_Nebiki <> 0D Then
+                Dim neb As Ctl_GcColorNum = Ctl(Of Ctl_GcColorNum)(f, "txtNebiki")
+                neb.Value = PI_Nebiki
+                neb.Modified = True
+                Invoke(f, "txtNebiki_Validating", neb, New CancelEventArgs())
+            End If
             Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
     End Function
@@ -138,6 +144,18 @@ Public Class D01Tests
             Invoke(f, "FncItiranKeyDown", cbo, New KeyEventArgs(Keys.Left))
             Assert.NotEqual(info.Fld(21).Retu, CInt(GetType(FRM_D01_001).GetField("m_curCol", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
         End Using
+    End Sub
+
+    ''' <summary>値引き -500 を入れた新規の見積を F5：見積金額合計（TOTAL_KIN）は明細 5000 に値引き行 -500 を1度だけ足した 4500</summary>
+    <Fact>
+    Public Sub F5_NewQuotationWithDiscount_TotalCountsDiscountOnce()
+        AddMasters()
+        Dim msgs As List(Of String) = SaveNewQuotation(-500D)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT TOTAL_KIN FROM D01_MIT_HD WHERE KAISYA_CD = @kai AND TOKSK_CD = @cd", ds, "D01",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_TOK))
+        Assert.True(ds.Tables("D01").Rows.Count = 1, String.Join(" / ", msgs))
+        Assert.Equal(4500D, CDec(ds.Tables("D01").Rows(0)("TOTAL_KIN")))
     End Sub
 
     ''' <summary>004 海外文書(見積)（DL41）：海外の得意先の見積を見積No の範囲で検索し、エクセル（F11）で見積書のファイルを書くこと</summary>
