@@ -325,6 +325,7 @@ Partial Public Class FRM_D31_001
                   'C.倉庫検索(K_SelNo=0)
                   If Not txtEditorStr_Cd.ReadOnly Then
 
+                    e.Handled = True
                     '倉庫抽出
                     nRtn = FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD)
                     If nRtn = FK01.RTN_OK Then
