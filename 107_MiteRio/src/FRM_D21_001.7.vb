@@ -141,6 +141,7 @@ Partial Public Class FRM_D21_001
                                     txtEditorStr_Cd.Modified = False
                                 End If
                             Else
+                                e.Handled = True
                                 ' The Space search limits warehouses to the user's business code.
                                 ' The Enter lookup below passes "" instead.
                                 intRetCODE = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
