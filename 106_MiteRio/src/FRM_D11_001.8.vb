@@ -277,16 +277,18 @@ Partial Public Class FRM_D11_001
                                 txtEditorStr_Cd.Modified = False
                             End If
                         Case fldId.LOT_NO
-                            ' The lot field is always handled, even when already empty, and the
-                            ' held lot record is reset with it.
+                            ' The lot field is always handled, even when already empty. An
+                            ' editable cell is cleared and the held lot record is reset with it.
                             e.Handled = True
-                            m_MeisaiInput_LotNo.Initialize()
-                            With txtEditorStr_Cd
-                                .Text = ""
-                                .Modified = True
-                            End With
-                            CellUpdateFromEditor()
-                            txtEditorStr_Cd.Modified = False
+                            If bCanInput Then
+                                m_MeisaiInput_LotNo.Initialize()
+                                With txtEditorStr_Cd
+                                    .Text = ""
+                                    .Modified = True
+                                End With
+                                CellUpdateFromEditor()
+                                txtEditorStr_Cd.Modified = False
+                            End If
                     End Select
                 Case Keys.Enter
                     If Not txtEditorStr_Cd.ReadOnly Then
