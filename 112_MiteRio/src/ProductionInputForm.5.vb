@@ -512,10 +512,12 @@ EndRtn:
                             e.Handled = True
                             ' Only the lot field is cleared by Delete or Back. For other fields
                             ' the key stays unhandled and goes on to FncItiranKeyDown.
-                            m_MeisaiInput_LotNo.Initialize()
-                            txtEditorStr_Cd.Text = "" : txtEditorStr_Cd.Modified = True
-                            Call CellUpdateFromEditor(Nothing)
-                            txtEditorStr_Cd.Modified = False
+                            If editFl Then
+                                m_MeisaiInput_LotNo.Initialize()
+                                txtEditorStr_Cd.Text = "" : txtEditorStr_Cd.Modified = True
+                                Call CellUpdateFromEditor(Nothing)
+                                txtEditorStr_Cd.Modified = False
+                            End If
                     End Select
                 Case Keys.Enter     'Enterキーが入力された時、入力されている文字列が変更されているか調べる
                     If Not txtEditorStr_Cd.ReadOnly Then
