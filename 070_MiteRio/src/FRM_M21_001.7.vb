@@ -31,6 +31,7 @@ Partial Public Class FRM_M21_001
         KeisyoWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -59,7 +60,7 @@ Partial Public Class FRM_M21_001
                     Case MstDef.defKousin.Del
                         ' The log entry is written before the delete, so it remains even when the
                         ' delete fails and the batch is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsKeisyo.FncDelete(udtData.CD, False, PO_ErrMsg)
                         ' GoTo EndSub leaves the Try with the result still -255. PO_ErrMsg keeps
                         ' whatever the failed call wrote into it.
@@ -67,13 +68,13 @@ Partial Public Class FRM_M21_001
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsKeisyo.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsKeisyo.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select
@@ -127,6 +128,7 @@ EndSub:
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
                 ' The loop stops at RowCount - 2, so the sheet's last row is never read or saved.
                 ' The code is taken from fixed column 2, the name from column 3 and the counter
@@ -180,6 +182,7 @@ EndSub:
                 Next
 
             End With
+            End Sub))
 
             '更新対象があれば
             If MitTekiyoWriteList(lstData, strMsg) < C_NORMAL Then GoTo ErrorExit
@@ -199,8 +202,8 @@ ErrorExit:
                         sf.GetMethod().ReflectedType.ToString() & vbCrLf & _
                         sf.GetMethod().Name
         Finally
-            ' This also shows exceptions caught above. The message box and the grid reads run on
-            ' the BackgroundWorker thread, because bgWorkerKousin_DoWork calls this routine.
+            ' This also shows exceptions caught above. The message box runs on the
+            ' BackgroundWorker thread, because bgWorkerKousin_DoWork calls this routine.
             If strMsg <> "" Then      'エラーメッセージあり？
                 MessageBox.Show(strMsg, "補助分類登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
@@ -228,6 +231,7 @@ ErrorExit:
         MitTekiyoWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -255,19 +259,19 @@ ErrorExit:
                     Case MstDef.defKousin.Del
                         ' Logged before the call, so the entry remains even if the call fails and
                         ' is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsMiTeki.FncDelete(udtData.CD, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsMiTeki.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsMiTeki.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select
@@ -319,6 +323,7 @@ EndSub:
 
         Try
 
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
                 ' Same classification as KousinMitTekiyo. Add and Upd here also send NM2 from
                 ' column 4, and both names go to NM1 and NM2 of gtypTekiyou.
@@ -362,6 +367,7 @@ EndSub:
                 Next
 
             End With
+            End Sub))
 
             '更新対象があれば
             If TekiyouWriteList(lstData, strMsg) < C_NORMAL Then GoTo ErrorExit
@@ -406,6 +412,7 @@ ErrorExit:
         TekiyouWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -433,19 +440,19 @@ ErrorExit:
                     Case MstDef.defKousin.Del
                         ' Logged before the call, so the entry remains even if the call fails and
                         ' is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsTekiyou.FncDelete(udtData.CD, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsTekiyou.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsTekiyou.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select
@@ -496,6 +503,7 @@ EndSub:
         Try
 
             '更新情報を取得
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
                 ' Same classification as KousinMitTekiyo. Add and Upd also send NM2 from column 4.
                 For i = 0 To .RowCount - 2
@@ -538,6 +546,7 @@ EndSub:
                 Next
 
             End With
+            End Sub))
 
             '更新対象があれば
             If BikouWriteList(lstData, strMsg) < C_NORMAL Then GoTo ErrorExit
@@ -582,6 +591,7 @@ ErrorExit:
         BikouWriteList = -255
         Try
             PO_ErrMsg = ""
+            Dim strTaisyoNm As String = CStr(Me.Invoke(New Func(Of String)(Function() cboTaisyo.Text)))
 
             '更新データ無し？
             If PI_WriteData Is Nothing Then GoTo NoUpdate
@@ -609,19 +619,19 @@ ErrorExit:
                     Case MstDef.defKousin.Del
                         ' Logged before the call, so the entry remains even if the call fails and
                         ' is rolled back.
-                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "削除, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsBikou.FncDelete(udtData.CD, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Insert）
                     Case MstDef.defKousin.Add
-                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "追加, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsBikou.FncInsert(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
 
                     'SQL文を表す文字列の取得（Update）
                     Case MstDef.defKousin.Upd
-                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & cboTaisyo.Text & ", コード：" & udtData.CD)
+                        FK01.FK01_WriteOpeLog("登録", "更新, 対象分類マスタ名: " & strTaisyoNm & ", コード：" & udtData.CD)
                         intRtn = m_clsBikou.FncUpdate(udtData, False, PO_ErrMsg)
                         If intRtn <> C_NORMAL Then GoTo EndSub
                 End Select

@@ -20,7 +20,7 @@ Public Module Com09
 
         Try
             '座標指定ではないので配置画面をPrimaryScreenに限定する
-            Dim WK_screen As Screen() = Screen.AllScreens
+            Dim WK_screen As Screen() = {Screen.PrimaryScreen}
             ' Horizontal and vertical placement are set independently. Any value other than Left
             ' or Right, Center included, centres the form on that axis.
             Select Case PI_PosH
@@ -31,7 +31,7 @@ Public Module Com09
                     ' area gets a negative Left.
                     PI_Form.Left = WK_screen(0).WorkingArea.Width - PI_Form.Width
                 Case Else
-                    ' Positions use the working area of the first entry in Screen.AllScreens and
+                    ' Positions use the working area of the primary screen and
                     ' count from 0,0. Example: a width of 1920 and a form 801 wide give 960 -
                     ' 400.5 = 559.5, which CInt rounds to the even 560.
                     PI_Form.Left = CInt((WK_screen(0).WorkingArea.Width / 2) - (PI_Form.Width / 2))
@@ -85,14 +85,14 @@ Public Module Com09
             'Y座標が作業領域からはみ出している場合
             If ParentCenterX < displayRect.Left OrElse displayRect.Width < PI_Form.Width Then
                 ParentCenterX = displayRect.Left
-            ElseIf displayRect.Width < ParentCenterX + PI_Form.Width Then
+            ElseIf displayRect.Right < ParentCenterX + PI_Form.Width Then
                 ' The form's right edge is aligned with the working area's right edge. Example:
                 ' with Left 0 and Width 1920, a form 600 wide at X 1500 moves to 1320.
                 ParentCenterX = displayRect.Left + (displayRect.Width - PI_Form.Width)
             End If
             If ParentCenterY < displayRect.Top OrElse displayRect.Height < PI_Form.Height Then
                 ParentCenterY = displayRect.Top
-            ElseIf displayRect.Height < ParentCenterY + PI_Form.Height Then
+            ElseIf displayRect.Bottom < ParentCenterY + PI_Form.Height Then
                 ParentCenterY = displayRect.Top + (displayRect.Height - PI_Form.Height)
             End If
 
@@ -154,7 +154,7 @@ Public Module Com09
         Dim WK_ctlParent As Control = Nothing
 
         Try
-            'RadioButtonで呼ばれた場合、同じ親コントロール内のコントロールはスルーする
+            'RadioButtonで呼ばれた場合、同じ親コントロール内のRadioButtonはスルーする
             Select Case TypeName(PI_Ctl)
                 ' TypeName matches the exact runtime class name, so a class derived from
                 ' RadioButton under any other name is handled like an ordinary control. Keeping
@@ -182,7 +182,8 @@ Public Module Com09
                     If (Not PI_TabStopOnly OrElse WK_nextCtl.TabStop) Then
                         'スルーすべきコントロールか調べる
                         If (WK_ctlParent Is Nothing OrElse WK_nextCtl.Parent Is Nothing _
-                            OrElse Not WK_nextCtl.Parent.Equals(WK_ctlParent)) Then
+                            OrElse Not WK_nextCtl.Parent.Equals(WK_ctlParent) _
+                            OrElse (TypeName(WK_nextCtl) <> "RadioButton" AndAlso TypeName(WK_nextCtl) <> "Ctl_ColorRadio")) Then
                             'RadioButtonの場合はチェックの有無を調べる
                             Select Case TypeName(WK_nextCtl)
                                 Case "RadioButton", "Ctl_ColorRadio"

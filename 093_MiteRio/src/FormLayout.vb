@@ -38,13 +38,13 @@ Module FormLayout
     '================================================================
     Public Sub COM09_LocateForm(ByRef PI_Form As Form, PI_PosH As Com09_PosH, PI_PosV As Com09_PosV)
 
-        ' Places PI_Form at an edge or the centre of the working area of Screen.AllScreens(0),
+        ' Places PI_Form at an edge or the centre of the working area of the primary screen,
         ' taking (0, 0) as the origin.
         Dim scrns As Screen()
         Dim strErrMsg As String = ""
 
         Try
-            scrns = Screen.AllScreens
+            scrns = {Screen.PrimaryScreen}
 
             'プライマリモニタの左上隅が(0, 0)
 
@@ -171,7 +171,7 @@ Module FormLayout
             ' is treated as an ordinary control.
             Select Case TypeName(PI_Ctl)
                 Case "RadioButton", "Ctl_ColorRadio"
-                    ' Members sharing the source radio button's parent are skipped, so the move
+                    ' Radio buttons sharing the source radio button's parent are skipped, so the move
                     ' leaves the group.
                     W_RadioGroup = PI_Ctl.Parent
             End Select
@@ -199,7 +199,9 @@ Module FormLayout
                         Dim W_FlgMoveOK As Boolean = True
                         If W_RadioGroup IsNot Nothing AndAlso
                             W_FocusTargetCtl.Parent IsNot Nothing AndAlso
-                            W_FocusTargetCtl.Parent.Equals(W_RadioGroup) = True Then
+                            W_FocusTargetCtl.Parent.Equals(W_RadioGroup) = True AndAlso
+                            (TypeName(W_FocusTargetCtl) = "RadioButton" OrElse
+                             TypeName(W_FocusTargetCtl) = "Ctl_ColorRadio") Then
                             W_FlgMoveOK = False
                         End If
 

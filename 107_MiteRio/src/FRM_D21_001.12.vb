@@ -381,6 +381,8 @@ Partial Class FRM_D21_001
             If m_curEditor Is txtEditorStr_Cd OrElse m_curEditor Is txtEditorStr_Nm Then
                 If CType(m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 AndAlso CType(m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> GrapeCity.Win.Editors.ButtonVisibility.NotShown Then
                     CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                Else
+                    CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                 End If
             End If
 
@@ -451,11 +453,6 @@ Partial Class FRM_D21_001
                         Case 11, 12, 13
                             ' The sign rules come from the slip type row found by intDenkuIdx.
                             If m_DenkuHtu(intDenkuIdx).SUR_FUGO = -1 AndAlso decValue <= 0 Then
-                                valSign = GrapeCity.Win.Editors.ValueSignControl.Negative
-                            Else
-                                valSign = GrapeCity.Win.Editors.ValueSignControl.Both
-                            End If
-                            If m_DenkuHtu(intDenkuIdx).TANKA_FUGO = -1 AndAlso decValue <= 0 Then
                                 valSign = GrapeCity.Win.Editors.ValueSignControl.Negative
                             Else
                                 valSign = GrapeCity.Win.Editors.ValueSignControl.Both
