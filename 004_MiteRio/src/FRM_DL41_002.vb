@@ -407,20 +407,20 @@ Public Class FRM_DL41_002
 
         Using fileDialog As FolderBrowserDialog = New FolderBrowserDialog()
 
-        ' An empty folder box starts the browser at gstrMyTmpDirNm.
-        If dirNm = "" Then
-            dirNm = gstrMyTmpDirNm
-        End If
+            ' An empty folder box starts the browser at gstrMyTmpDirNm.
+            If dirNm = "" Then
+                dirNm = gstrMyTmpDirNm
+            End If
 
-        fileDialog.Description = "海外文書(見積)の保存先を指定してください"
-        fileDialog.SelectedPath = dirNm
+            fileDialog.Description = "海外文書(見積)の保存先を指定してください"
+            fileDialog.SelectedPath = dirNm
 
-        ' Cancelling the browser leaves the folder box unchanged.
-        If fileDialog.ShowDialog() = DialogResult.OK Then
-            'フォルダパスの取得
-            dirNm = fileDialog.SelectedPath.Trim
-            txtOutDir.Text = dirNm
-        End If
+            ' Cancelling the browser leaves the folder box unchanged.
+            If fileDialog.ShowDialog() = DialogResult.OK Then
+                'フォルダパスの取得
+                dirNm = fileDialog.SelectedPath.Trim
+                txtOutDir.Text = dirNm
+            End If
         End Using
 
     End Sub

@@ -424,15 +424,13 @@ Public Class FRM_LU20_001
             If GetKaisyuYoteiData() < 0 Then Exit Sub
 
             '抽出データが無ければここで処理終了
-            If m_ds.Tables.Count < 1 Then
-                ' With no tables at all the search ends here with the zero-result message, and
-                ' the screen returns to Init, which disables print and Excel.
+            If m_ds.Tables.Count < 1 OrElse m_ds.Tables(0).Rows.Count = 0 Then
+                ' With no rows the search ends here with the zero-result message, and the
+                ' screen returns to Init, which disables print and Excel.
                 Call SubChangeMode(MyMode.Init)
                 strMSG = "集計結果は０件でした。"
                 Exit Try
             End If
-            ' Only table 0 is tested for rows. When it is empty the grid is not refilled; the
-            ' screen returns to Init, which disables print and Excel, and the zero-result message is shown.
             If m_ds.Tables(0).Rows.Count <> 0 Then
 
                 m_frmSyori.SetBarValue(1, 0, 0)
@@ -452,10 +450,6 @@ Public Class FRM_LU20_001
                 spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Nearest, FarPoint.Win.Spread.HorizontalPosition.Nearest)
                 spdMain.ActiveSheet.SetActiveCell(0, 0)                             'セルにフォーカス移動
                 spdMain.ShowActiveCell(FarPoint.Win.Spread.VerticalPosition.Bottom, FarPoint.Win.Spread.HorizontalPosition.Right)
-            Else
-                Call SubChangeMode(MyMode.Init)
-                strMSG = "集計結果は０件でした。"
-                Exit Try
             End If
 
             '一覧表示画面を最前面に

@@ -63,8 +63,7 @@ Module MDL_LU20_001
 
                         'カレント行のコードを記録
                         strGRP_CD = CStr(PO_ds.Tables(0).Rows(I).Item("GRP_CD"))
-                        ' GRP_RM becomes the table name, which later appears in the subtotal
-                        ' label.
+                        ' GRP_RM becomes the table name, which becomes the sheet name.
                         strGRP_RM = PO_ds.Tables(0).Rows(I).Item("GRP_RM").ToString
 
                         While strGRP_CD = CStr(PO_ds.Tables(0).Rows(I).Item("GRP_CD"))
@@ -128,7 +127,7 @@ Module MDL_LU20_001
                     ' Values are positional and must follow the SELECT column order of SubMakeSql:
                     ' GRP_CD, GRP_RM, KAISYU_YMD1, SEQSK_CD (here the label), SEQSK_RM,
                     ' KAISYU_YMD2, the seven amounts, then SIME_YMD.
-                    dsTbl.Rows.Add(CStr(dsTbl.Rows(0).Item("GRP_CD")), dsTbl.Rows(0).Item("GRP_RM").ToString, "", "＊" & dsTbl.TableName & "計＊", _
+                    dsTbl.Rows.Add(CStr(dsTbl.Rows(0).Item("GRP_CD")), dsTbl.Rows(0).Item("GRP_RM").ToString, "", "＊" & dsTbl.Rows(0).Item("GRP_RM").ToString & "計＊", _
                         "", "", grpingCol(genmKinCol.All), grpingCol(genmKinCol.Furikomi), grpingCol(genmKinCol.Genkin) _
                         , grpingCol(genmKinCol.Tegata), grpingCol(genmKinCol.Kogitte), grpingCol(genmKinCol.Koufuri), grpingCol(genmKinCol.Sonota), "")
                 End If

@@ -107,8 +107,6 @@ Public Class FRM_LU13_002
         ' Any exit before Return 0 reports -255.
         MyInitialize = -255
 
-        Dim strErrMsg As String = ""
-
         Try
             PO_ErrMsg = ""
 

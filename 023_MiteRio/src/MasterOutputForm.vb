@@ -267,37 +267,37 @@ Public Class MasterOutputForm
         Dim strMsg As String = ""
         Try
             Using xlsDialog As New System.Windows.Forms.SaveFileDialog
-            If Trim(txtFileNm.Text) <> "" Then
-                Try
-                    ' GetName and GetParentPath throw on a path they cannot parse. In that case
-                    ' the dialog falls back to the master name in the temp directory.
-                    xlsDialog.FileName = FileIO.FileSystem.GetName(Trim(txtFileNm.Text))
-                    xlsDialog.InitialDirectory = FileIO.FileSystem.GetParentPath(Trim(txtFileNm.Text))
-                Catch Exp As Exception
+                If Trim(txtFileNm.Text) <> "" Then
+                    Try
+                        ' GetName and GetParentPath throw on a path they cannot parse. In that case
+                        ' the dialog falls back to the master name in the temp directory.
+                        xlsDialog.FileName = FileIO.FileSystem.GetName(Trim(txtFileNm.Text))
+                        xlsDialog.InitialDirectory = FileIO.FileSystem.GetParentPath(Trim(txtFileNm.Text))
+                    Catch Exp As Exception
+                        xlsDialog.FileName = m_MasterNm & "リスト"
+                        xlsDialog.InitialDirectory = gstrMyTmpDirNm
+                    End Try
+                Else
                     xlsDialog.FileName = m_MasterNm & "リスト"
                     xlsDialog.InitialDirectory = gstrMyTmpDirNm
-                End Try
-            Else
-                xlsDialog.FileName = m_MasterNm & "リスト"
-                xlsDialog.InitialDirectory = gstrMyTmpDirNm
-            End If
-            If m_ListType = defMstOutListType.Excel Then
-                xlsDialog.Filter = "エクセルファイル(*.xlsx)|*.xlsx|すべてのファイル(*.*)|*.*"
-            Else
-                xlsDialog.Filter = "テキストファイル(*.txt)|*.txt|CSVファイル(*.csv|*.csv|すべてのファイル(*.*)|*.*"
-            End If
+                End If
+                If m_ListType = defMstOutListType.Excel Then
+                    xlsDialog.Filter = "エクセルファイル(*.xlsx)|*.xlsx|すべてのファイル(*.*)|*.*"
+                Else
+                    xlsDialog.Filter = "テキストファイル(*.txt)|*.txt|CSVファイル(*.csv|*.csv|すべてのファイル(*.*)|*.*"
+                End If
 
-            ' FilterIndex is 1-based, so this selects the first filter: xlsx or txt.
-            xlsDialog.FilterIndex = 1
+                ' FilterIndex is 1-based, so this selects the first filter: xlsx or txt.
+                xlsDialog.FilterIndex = 1
 
-            '' ダイアログボックスのタイトルを設定します
-            xlsDialog.Title = "保存先のファイルを指定してください"
+                '' ダイアログボックスのタイトルを設定します
+                xlsDialog.Title = "保存先のファイルを指定してください"
 
-            'ダイアログを表示します
-            If xlsDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                txtFileNm.Text = xlsDialog.FileName
-                txtFileNm.Focus()
-            End If
+                'ダイアログを表示します
+                If xlsDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    txtFileNm.Text = xlsDialog.FileName
+                    txtFileNm.Focus()
+                End If
             End Using
 
         Catch Exp As Exception

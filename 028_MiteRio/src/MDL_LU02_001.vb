@@ -576,7 +576,7 @@ Module MDL_LU02_001
 
             ' This block runs only when exactly one import flag is on. IMPORT_FL 0 is normal entry and 2
             ' is FB import, matching the インポート label in MakeCellDef.
-            If Not (.ImportFl_None AndAlso .ImportFl_Fb) AndAlso (.ImportFl_None OrElse .ImportFl_Fb) Then
+            If .ImportFl_None <> .ImportFl_Fb Then
                 Dim _SQL As New StringBuilder
                 _SQL.Length = 0
                 If .ImportFl_None Then _SQL.AppendLine("H.IMPORT_FL = " & 0 & "  ")

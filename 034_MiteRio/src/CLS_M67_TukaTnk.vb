@@ -217,7 +217,6 @@ Public Class CLS_M67_TukaTnk
                 PO_ErrMsg = "通貨別単価マスタの読み込みに失敗しました。"
                 Exit Try
             ElseIf udtErr = Com01Def.Com01Err.Inv Then
-                ' As in the list version, the required-currency check is made before the read.
                 iRtn = 15
                 Exit Try
             End If

@@ -127,7 +127,7 @@ Partial Public Class PublicationSettingsForm
             Case "btnF12"
                 lblSetumei.Text = "【終了】入力/変更内容を破棄してこの画面を終了します"
 
-            Case "radKokaiKbn_All", "radKokaiKbn_Hi", "radKokaiKbn_Kokai", "KokaiKbnPublicRadio", "KokaiKbnPrivateRadio"
+            Case "radKokaiKbn_All", "KokaiKbnPublicRadio", "KokaiKbnPrivateRadio"
                 lblSetumei.Text = "【公開区分】指定した公開区分で絞り込みます"
             Case "radStatus_All", "radStatus_Yuko", "radStatus_Muko"
                 lblSetumei.Text = "【ステータス】指定したステータスで絞り込みます"
@@ -149,7 +149,7 @@ Partial Public Class PublicationSettingsForm
                 lblSetumei.Text = "【取引先名】取引先名を指定して絞り込みます"
             Case "txtFileNm"
                 lblSetumei.Text = "【ファイル名】ファイル名を指定して絞り込みます"
-            Case "txtPgNm", "PageNameText"
+            Case "PageNameText"
                 lblSetumei.Text = "【処理名】処理名を指定して絞り込みます"
             Case "btnSearch"
                 lblSetumei.Text = "【検索】クリックすると指定した条件で検索します"

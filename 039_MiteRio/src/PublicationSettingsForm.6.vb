@@ -214,6 +214,7 @@ Partial Public Class PublicationSettingsForm
                         WW_MailSicired = 1
                         WW_ErrInfoAll = WW_ErrInfoAll & "◆エラー対象 [ﾒｰﾙｱﾄﾞﾚｽ(ﾒｲﾝ)] " & CStr(WW_WRChoboInfo.Tables(0).Rows(j)("UserMail")).Trim & " / [得意先名] " & CType(WW_WRChoboInfo.Tables(0).Rows(j)("TOKSK_NM1"), String) & vbCrLf
                         WW_ErrInfoAll = WW_ErrInfoAll & "エラー内容：" & PO_ErrMsg & vbCrLf & vbCrLf
+                        PO_ErrMsg = ""
                         GoTo Next_j
                     End If
 

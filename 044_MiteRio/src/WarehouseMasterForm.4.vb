@@ -501,7 +501,7 @@ Partial Public Class WarehouseMasterForm
 
                 End If
             End With
-                                        End Sub))
+            End Sub))
 
 
             '一覧を取得

@@ -1042,7 +1042,6 @@ Public Class FbTransferForm
                                 & "　" & gstrXlsDirNm & "\" & m_ExcelTemplateNm & vbCrLf _
                                 & "内に、シート名「" & C_XLS_SHEET_NM & "」が存在しないか破損しているため、" & vbCrLf _
                                 & "処理を行えません。"
-                    Exit Try
                 End Try
                 If PO_ErrMsg <> "" Then Exit Try
 

@@ -238,7 +238,8 @@ Partial Public Class FRM_D81_001
                 If m_GamenKyoka.RowAdd Then
                     nLastRow = nLastRow - m_SpdInfo.DanSuu
                 End If
-                For nRow As Integer = PI_FirstRow_of_FuriKin + .DanSuu To Math.Min(PI_FirstRow_of_FuriKin + .DanSuu, nLastRow - .DanSuu + 1) Step .DanSuu
+                Dim nRow As Integer = PI_FirstRow_of_FuriKin + .DanSuu
+                If nRow <= nLastRow - .DanSuu + 1 Then
                     Dim bDel As Boolean
                     With .Fld(0)
                         bDel = SpdComm.GetCellValue_Boolean(spd1_Main, nRow + .Dan, .Retu)
@@ -248,9 +249,8 @@ Partial Public Class FRM_D81_001
                     End With
                     If Not bDel AndAlso strDenkuCd = m_DenkuSha(nDenkuIdx).DENKU_CD Then
                         nTargetRow = nRow
-                        Exit For
                     End If
-                Next
+                End If
 
                 ' An existing fee row is always rewritten, even with a 0 fee, so a stale fee is
                 ' cleared. A new row is only added for a non-zero fee.

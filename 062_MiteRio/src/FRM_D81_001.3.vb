@@ -103,14 +103,10 @@ Partial Public Class FRM_D81_001
             Case "Ctl_GcCdBox"                 'Ctl_GcCdBox
                 bChanged = (CType(sender, Ctl_GcCdBox)).Modified
             Case "Ctl_ColorCheck"           ' Ctl_ColorCheck
-                ' A check box counts as changed only when it ends up checked. Unchecking it
-                ' leaves bChanged False here.
-                bChanged = (CType(sender, Ctl_ColorCheck)).Checked
+                ' A click on the check box always counts as a change.
+                bChanged = True
             Case Else                       ' その他コントロール
         End Select
-        If sender Is chkFbFl AndAlso Not chkFbFl.Checked Then
-            bChanged = True
-        End If
 
         If bChanged Then
             'データ変更

@@ -385,21 +385,21 @@ Public Class FRM_DL42_002
         '参照ダイアログの起動
         Using cdlg As New System.Windows.Forms.FolderBrowserDialog()
 
-        ' An empty folder box starts the dialog in the program's temp folder.
-        If strDefPath = "" Then
-            strDefPath = FK01.gstrMyTmpDirNm
-        End If
+            ' An empty folder box starts the dialog in the program's temp folder.
+            If strDefPath = "" Then
+                strDefPath = FK01.gstrMyTmpDirNm
+            End If
 
-        cdlg.Description = "海外文書(受注)の保存先を指定してください"
-        cdlg.SelectedPath = strDefPath
+            cdlg.Description = "海外文書(受注)の保存先を指定してください"
+            cdlg.SelectedPath = strDefPath
 
 
-        ' On cancel, the folder box keeps its previous text.
-        If cdlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' On cancel, the folder box keeps its previous text.
+            If cdlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            strDefPath = cdlg.SelectedPath.Trim
-            Me.txtOutDir.Text = strDefPath
-        End If
+                strDefPath = cdlg.SelectedPath.Trim
+                Me.txtOutDir.Text = strDefPath
+            End If
         End Using
 
     End Sub

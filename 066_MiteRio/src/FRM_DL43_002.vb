@@ -486,21 +486,21 @@ Public Class FRM_DL43_002
 
         Using fbDialog As New FolderBrowserDialog
 
-        ' An empty output folder opens the dialog at gstrMyTmpDirNm.
-        If sOutDir = "" Then
-            '出力先がない場合は、既定の作業フォルダ
-            sOutDir = gstrMyTmpDirNm
-        End If
+            ' An empty output folder opens the dialog at gstrMyTmpDirNm.
+            If sOutDir = "" Then
+                '出力先がない場合は、既定の作業フォルダ
+                sOutDir = gstrMyTmpDirNm
+            End If
 
-        fbDialog.Description = "海外文書(売上)の保存先を指定してください"
-        '既定のパス
-        fbDialog.SelectedPath = sOutDir
+            fbDialog.Description = "海外文書(売上)の保存先を指定してください"
+            '既定のパス
+            fbDialog.SelectedPath = sOutDir
 
-        If fbDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            ' The text box changes only on OK; cancelling leaves it as it was.
-            sOutDir = fbDialog.SelectedPath.Trim
-            Me.txtOutDir.Text = sOutDir
-        End If
+            If fbDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                ' The text box changes only on OK; cancelling leaves it as it was.
+                sOutDir = fbDialog.SelectedPath.Trim
+                Me.txtOutDir.Text = sOutDir
+            End If
         End Using
     End Sub
 

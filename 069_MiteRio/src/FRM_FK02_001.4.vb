@@ -262,20 +262,18 @@ Partial Public Class FRM_FK02_001
 
         Try
 
+            ' With no result table or no rows there is nothing to return, and the dialog stays
+            ' open.
+            If m_ds.Tables.Count = 0 Then Exit Sub
+            If m_ds.Tables(0).Rows.Count = 0 Then Exit Sub
+
             '品名検索複数選択モード+品名検索複数選択モード当該画面で品名が１つでも選択される場合は詳細検索モードへ（２画面目へ行く）
             If m_iniFK02Mode = FK02.FK02Mode.Hin_Multi Then
-                If m_ds.Tables.Count = 0 Then Exit Sub
-                If m_ds.Tables(0).Rows.Count = 0 Then Exit Sub
                 dr = m_ds.Tables(0).Rows(Me.spdMain.ActiveSheet.ActiveRowIndex)
                 AddRow_spdSub(dr)
                 Exit Sub
             End If
 
-
-            ' With no result table or no rows there is nothing to return, and the dialog stays
-            ' open.
-            If m_ds.Tables.Count = 0 Then Exit Sub
-            If m_ds.Tables(0).Rows.Count = 0 Then Exit Sub
 
             ' The globals are restored before the record is copied, so the mode used by the Select
             ' Case is the initial one.

@@ -116,8 +116,7 @@ Public Class FRM_FK05
             ' 列設定
             '------------------------------
             If Not SpdColumnSetting(PO_ErrMsg) = 0 Then
-                ' Leaving here keeps the return value at -255. SpdDataSetting reports failure
-                ' only through PO_ErrMsg, and its Integer result is never assigned.
+                ' Leaving here keeps the return value at -255.
                 Exit Function
             End If
 
@@ -300,7 +299,7 @@ Public Class FRM_FK05
     '----------------------------------------------------------------------
     ' 機能      : データ設定
     '
-    ' 返り値    : 0
+    ' 返り値    : 0：正常終了 , -255：異常終了
     '
     ' 機能説明  : スプレッドに表示するデータを設定する
     '----------------------------------------------------------------------
@@ -355,6 +354,7 @@ Public Class FRM_FK05
             Dim sf As StackFrame = st.GetFrame(0)
 
             PO_ErrMsg = ex.Message + vbCrLf + vbCrLf + sf.GetMethod.ReflectedType.ToString + vbCrLf + sf.GetMethod.Name
+            SpdDataSetting = -255
             Exit Function
         End Try
     End Function

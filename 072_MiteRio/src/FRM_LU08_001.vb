@@ -362,8 +362,8 @@ Public Class FRM_LU08_001
             m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ作成中", "データ編集中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
-            'ワークテーブルに抽出データを作成する
             SubChangeMode(MyMode.Init)
+            'ワークテーブルに抽出データを作成する
             If GetUriNikkeiData() < 0 Then Exit Sub
             ' The last row of a table is treated as its total row. A first table with one row or
             ' fewer therefore counts as no result, and the grid stays hidden.
@@ -587,16 +587,16 @@ Public Class FRM_LU08_001
             If PrintCommon(False, msg) < 0 Then Exit Sub
 
             Using frmView As New FRM_COM01_Preview(C_GAMEN_NAME, gstrMyTmpDirNm & "\" & C_GAMEN_NAME, sPrinterNm)
-            ' The document is taken from the report after PrintCommon has ended it, under the same
-            ' name the sheet was started with.
-            frmView.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
-            If chkPreview.Checked = True Then
-                'プレビューありの時
-                frmView.ShowDialog(Me)
-            Else
-                '直接印刷する
-                frmView.PrintDirect()
-            End If
+                ' The document is taken from the report after PrintCommon has ended it, under the same
+                ' name the sheet was started with.
+                frmView.SetDocument(XlsxReport1.GetDocument(C_GAMEN_NAME))
+                If chkPreview.Checked = True Then
+                    'プレビューありの時
+                    frmView.ShowDialog(Me)
+                Else
+                    '直接印刷する
+                    frmView.PrintDirect()
+                End If
             End Using
 
         Catch ex As Exception

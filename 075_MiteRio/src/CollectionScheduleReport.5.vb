@@ -251,7 +251,6 @@ Partial Module CollectionScheduleReport
         ' Clears the shared builder so repeated calls do not add conditions twice.
         m_JokenSqlJI.Length = 0
 
-        Dim WW_Str As New StringBuilder
 
         ' Stays -255 until all conditions are built. The caller uses Call and does not read the
         ' return value.

@@ -453,7 +453,7 @@ Public Class FRM_LZ14_001
                     m_hinKei.HinCd.Trim <> CStr(row("HIN_CD")).Trim Then
 
                     '商品が切り替わったので商品計を出力
-                    If Not (spdMain.ActiveSheet Is Nothing) Then
+                    If spdMain.ActiveSheetIndex > 0 Then
                         nRtn = AddRowHinKei(True, strErrMsg)
                         If nRtn < 0 Then
                             Exit Function

@@ -1879,11 +1879,7 @@ STP_END:
             '抽出条件の設定
             m_clsSirTnk.m_Joken.Initialize()
             m_clsSirTnk.m_Joken.SirskCd = m_sirskCd
-            If m_gtankaFl = "P" Then
-                m_clsSirTnk.m_Joken.GTankaFl = "P"
-            Else
-                m_clsSirTnk.m_Joken.GTankaFl = "K"
-            End If
+            m_clsSirTnk.m_Joken.GTankaFl = m_gtankaFl
             m_clsSirTnk.m_Joken.AllHin = m_allHin
             m_clsSirTnk.m_Joken.UseKakeRate = m_useKakeRate
             ' SelectedIndex arrives as the worker argument and is passed straight through, matching

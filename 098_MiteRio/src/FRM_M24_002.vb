@@ -1954,8 +1954,9 @@ Public Class FRM_M24_002
 
             With Me.spdMaster.ActiveSheet
 
-                ' Each row is compared only with the next one. This finds duplicates because every
-                ' amount edit re-sorts the grid, so equal amounts sit next to each other. Example:
+                ' Each row is compared only with the next row not marked for deletion. This finds
+                ' duplicates because every amount edit re-sorts the grid, so equal amounts sit next
+                ' to each other. Example:
                 ' 10,000 / 10,000 / 9,999,999 stops at row 0. The last pair includes the blank
                 ' entry row, whose empty amount reads as 0.
                 For i As Integer = 0 To .RowCount - 2

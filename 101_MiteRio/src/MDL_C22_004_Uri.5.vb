@@ -483,9 +483,9 @@ LOT_CHK_END:
                                         AddToImpErrLst(m_ImpDataErrLst, 1, PO_sLineArray(0).ToString())
                                     End If
                                     AddToImpErrLst(m_ImpDataErrLst, CInt(tbl.Rows(i)("RowIdxInTxtFile")), CStr(PO_sLineArray(CInt(tbl.Rows(i)("RowIdxInTxtFile")) - 1).ToString()))
-                                    If i = tbl.Rows.Count - 1 OrElse tbl.Rows(i + 1)("IMP_KEY").ToString() <> strImpKeyLast Then GoTo CONTINUE_DO
                                 End If
                             Next
+                            GoTo CONTINUE_DO
                             If m_ImpDataErrLst.Count <> 0 AndAlso m_joken.TorikomiErrType = enmTorikomiErrType.AllErr Then
                                 ' インポートエラーがあり、取込優先パラメタが「エラーがあってもすべて取込む」でない場合、見出し情報を追加しない。
                                 GoTo CONTINUE_DO

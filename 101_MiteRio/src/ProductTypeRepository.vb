@@ -857,7 +857,7 @@ Exit_Renamed:
         Dim intRtn As Com01Def.Com01Err
         Dim blnCmt As Boolean = False
         Dim intChkRtn As Integer
-        ' Returns 0 on success, -105 when the product master uses the type, -150 when already
+        ' Returns 0 on success, -105 when the type is in use, -150 when already
         ' deleted, -115 on a lock conflict during the DELETE, and -255 otherwise.
         Dim intRtnCs As Integer = -255
 
@@ -1055,9 +1055,9 @@ Exit_Renamed:
     End Function
 
     ''' <summary>
-    ''' Checks whether a product type is still referenced. Returns 0 when unused, 15 when no
-    ''' body table but the product master uses it, and -255 when a body table uses it or a query
-    ''' fails. PO_ErrMsg names the table in both refusal cases.
+    ''' Checks whether a product type is still referenced. Returns 0 when unused, 15 when a
+    ''' body table or the product master uses it, and -255 when a query fails. PO_ErrMsg names
+    ''' the table that uses it.
     ''' </summary>
     Public Function FncDeleteCheck(PI_DelCd As String _
                                     , ByRef PO_ErrMsg As String) As Integer

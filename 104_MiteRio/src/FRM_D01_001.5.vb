@@ -611,12 +611,13 @@ Partial Public Class FRM_D01_001
                     If Me.txtZeiSum.SideButtons(0).Visible Then
                         e.Handled = True
                         Using frm As New FRM_D01_010(m_Target.TAX_PROC_FL)
-                        ' When the dialog is cancelled the tax total and the update button stay as
-                        ' they were. Exit Sub still runs the Finally block, but strErrMsg is empty
-                        ' there, so no message appears.
-                        If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
-                            Exit Sub
-                        End If
+                            ' When the dialog is cancelled the tax total and the update button stay as
+                            ' they were. Exit Sub still runs the Finally block, but strErrMsg is empty
+                            ' there, so no message appears.
+                            If frm.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
+                                Exit Sub
+                            End If
+                        End Using
                         ' The tax total is rebuilt from zero as the sum of IKKATUZEI over every
                         ' entry of g_TotalByZeirit. For example, entries of 800 and 100 give 900.
                         ' An empty list leaves the total at 0.
@@ -634,7 +635,6 @@ Partial Public Class FRM_D01_001
                         ' just before.
                         txtZeiSum_Validating(Nothing, Nothing)
                         ChangeKosinBtnStateToCanUse()
-                        End Using
                     End If
             End Select
         Catch ex As System.Exception

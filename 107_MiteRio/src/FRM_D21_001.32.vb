@@ -179,17 +179,17 @@ Partial Public Class FRM_D21_001
                     ' A line type with GENKAKE_FL = 0 is allowed under any header setting. A
                     ' nonzero value must match the header's value.
                     If DenkuRetu >= 0 Then
-                    Select Case Me.m_DenkuHtu(DenkuRetu).GENKAKE_FL
-                        Case Is <> 0
-                            If Me.m_DenkuHtu(DenkuRetu).GENKAKE_FL <> Me.m_Target.GENKAKE_FL Then
-                                PO_ErrRow = DanRow + Me.m_SpdInfo.Fld(1).Dan
-                                PO_ErrCol = Me.m_SpdInfo.Fld(1).Retu
-                                PO_ErrMsg = "この伝票の現掛区分では、伝区に「" & Me.m_DenkuHtu(DenkuRetu).DENKU_RM & "」を指定することはできません。"
-                                Exit Try
+                        Select Case Me.m_DenkuHtu(DenkuRetu).GENKAKE_FL
+                            Case Is <> 0
+                                If Me.m_DenkuHtu(DenkuRetu).GENKAKE_FL <> Me.m_Target.GENKAKE_FL Then
+                                    PO_ErrRow = DanRow + Me.m_SpdInfo.Fld(1).Dan
+                                    PO_ErrCol = Me.m_SpdInfo.Fld(1).Retu
+                                    PO_ErrMsg = "この伝票の現掛区分では、伝区に「" & Me.m_DenkuHtu(DenkuRetu).DENKU_RM & "」を指定することはできません。"
+                                    Exit Try
 
 
-                            End If
-                    End Select
+                                End If
+                        End Select
                     End If
 
                     '商品コードは必須

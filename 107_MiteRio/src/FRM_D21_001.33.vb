@@ -750,14 +750,14 @@ GetRetrySiir:
             ' This runs on the worker thread, so the form keeps responding while the program runs.
             Using proc As System.Diagnostics.Process =
                     System.Diagnostics.Process.Start(m_BgKick_WithWait.ExeFullPath, CmdLine)
-            ' IsKickOk is True only between a successful start and the program's exit. IsEntryOk
-            ' is cleared once the program exits.
-            m_BgKick_WithWait.IsKickOk = True
+                ' IsKickOk is True only between a successful start and the program's exit. IsEntryOk
+                ' is cleared once the program exits.
+                m_BgKick_WithWait.IsKickOk = True
 
-            proc.WaitForExit()
-            m_BgKick_WithWait.IsKickOk = False
+                proc.WaitForExit()
+                m_BgKick_WithWait.IsKickOk = False
 
-            m_BgKick_WithWait.IsEntryOk = False
+                m_BgKick_WithWait.IsEntryOk = False
             End Using
 
 

@@ -1010,7 +1010,7 @@ Module PayableBalanceReport
             SQL.Length = 0
             SQL.Append("DELETE FROM WLS30_KAIKAKE_2 ")
             SQL.Append("WHERE ")
-            SQL.Append(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD ='" & gstrKaiCd & "' AND ")
+            SQL.Append(" TANID = @TANID AND KAISYA_CD = @KAISYA_CD AND ")
             SQL.Append(" SIRSK_CD IN ( ")
             SQL.Append(" SELECT WK.SIRSK_CD FROM ")
             SQL.Append(" WLS30_KAIKAKE_2 AS WK ")
@@ -1028,7 +1028,7 @@ Module PayableBalanceReport
             SQL.Append(" WK.KAISYA_CD ='" & gstrKaiCd & "' ")
             SQL.Append(")")
 
-            If gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+            If gcnnMain.RunSql(SQL.ToString, 0, New SqlClient.SqlParameter("@TANID", gstrTanmatu), New SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd)) < 0 Then
                 PO_ErrMsg = "買掛2次ワークの更新に失敗しました。(使用区分OFFﾚｺｰﾄﾞ削除)"
                 Exit Function
             End If

@@ -1016,7 +1016,7 @@ Module MDL_LU30_001
             ' balances are zero. Such a customer with any balance or movement stays on the list.
             w_sql.AppendLine("DELETE FROM WLU30_URIKAKE_2 ")
             w_sql.AppendLine("WHERE ")
-            w_sql.AppendLine(" TANID = '" & gstrTanmatu & "' AND KAISYA_CD ='" & gstrKaiCd & "' AND ")
+            w_sql.AppendLine(" TANID = @TANID AND KAISYA_CD = @KAISYA_CD AND ")
             w_sql.AppendLine(" TOKSK_CD IN ( ")
             w_sql.AppendLine(" SELECT WK.TOKSK_CD FROM ")
             w_sql.AppendLine(" WLU30_URIKAKE_2 AS WK ")
@@ -1033,7 +1033,7 @@ Module MDL_LU30_001
             w_sql.AppendLine(" WK.TANID = '" & gstrTanmatu & "' AND ")
             w_sql.AppendLine(" WK.KAISYA_CD ='" & gstrKaiCd & "' ")
             w_sql.AppendLine(")")
-            w_rtn = gcnnMain.RunSql(w_sql.ToString, 0)
+            w_rtn = gcnnMain.RunSql(w_sql.ToString, 0, New SqlClient.SqlParameter("@TANID", gstrTanmatu), New SqlClient.SqlParameter("@KAISYA_CD", gstrKaiCd))
             If w_rtn < 0 Then
                 PO_ErrMsg = "売掛2次ワークの更新に失敗しました。(使用区分OFFﾚｺｰﾄﾞ削除)"
                 Exit Function

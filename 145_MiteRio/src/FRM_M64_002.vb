@@ -310,8 +310,8 @@ Public Class FRM_M64_002
 #End Region
 
     ''' <summary>
-    ''' Returns 0 on success and -255 on error or cancel, with PO_ErrMsg set; the header line is
-    ''' always joined with tabs, while data rows use PI_Kugiri.
+    ''' Returns 0 on success and -255 on error or cancel, with PO_ErrMsg set; the header and the
+    ''' data rows are both joined with PI_Kugiri.
     ''' </summary>
     Private Function MakeTxt(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), _
                              ByRef PI_FileNm As String, _

@@ -49,6 +49,19 @@ Public Class C11Tests
         Return f
     End Function
 
+    ''' <summary>更新（F5）：保存の処理が終わるまで待ち、出たメッセージを返す</summary>
+    Private Shared Function Save(ByVal f As SkipSettingsForm) As List(Of String)
+        Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
+            Sub(texts)
+                Dim bw = CType(f.GetType().GetProperty("bgWorkerKousin", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
+                Dim sw As Stopwatch = Stopwatch.StartNew()
+                Do
+                    Application.DoEvents()
+                    Threading.Thread.Sleep(20)
+                Loop While (bw.IsBusy OrElse Not f.Enabled) AndAlso sw.Elapsed.TotalSeconds < 20
+            End Sub)
+    End Function
+
     <Fact>
     Public Sub Update_WritesEveryItemForANewStaffWithTheShownAreaChecked()
         Using f As SkipSettingsForm = Open()
@@ -59,16 +72,7 @@ Public Class C11Tests
             Invoke(f, "btnAllCheck_Click", Nothing, EventArgs.Empty)
             Assert.True(lst.Items.Cast(Of ListViewItem).All(Function(it) it.Checked))
 
-            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
-                Sub(texts)
-                    Dim bw = CType(f.GetType().GetProperty("bgWorkerKousin", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
-                    Dim sw As Stopwatch = Stopwatch.StartNew()
-                    Do
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    Loop While (bw.IsBusy OrElse Not f.Enabled) AndAlso sw.Elapsed.TotalSeconds < 20
-                End Sub)
-            Assert.Empty(msgs)
+            Assert.Empty(Save(f))
         End Using
         '全担当者用の 9 分類の全項目（333 行）を書き、チェックは発注（DEN_BNR_CD 0）の 45 項目だけ
         Assert.Equal(333, Count("COUNT(*)"))
@@ -84,15 +88,7 @@ Public Class C11Tests
             Ctl(Of RadioButton)(f, "radBunruiSir").Checked = True
             Ctl(Of RadioButton)(f, "radBunruiHtu").Checked = True
             Assert.True(Ctl(Of ListView)(f, "lstView").Items.Cast(Of ListViewItem).All(Function(it) it.Checked))
-            Dim bw = CType(f.GetType().GetProperty("bgWorkerKousin", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f), ComponentModel.BackgroundWorker)
-            Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
-                Sub(texts)
-                    Dim sw As Stopwatch = Stopwatch.StartNew()
-                    Do
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    Loop While (bw.IsBusy OrElse Not f.Enabled) AndAlso sw.Elapsed.TotalSeconds < 20
-                End Sub))
+            Assert.Empty(Save(f))
         End Using
         Assert.Equal(45, Count("SUM(CHECK_FL)", " AND DEN_BNR_CD = '0'"))
     End Sub

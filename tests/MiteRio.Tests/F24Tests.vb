@@ -64,19 +64,17 @@ Public Class F24Tests
         Next
     End Sub
 
-    <Fact>
-    Public Sub F5_WritesTheJournalTextAndMarksTheSlipTransferred()
-        Dim txt As String = Path.Combine(m_dir, "daijin.txt")
+    ''' <summary>未転記分・伝票日付 2099/12/01～2099/12/31・売上を伝票転記、摘要は伝票摘要で PI_Txt に実行（F5）：出たメッセージ</summary>
+    Private Shared Function RunF5(ByVal PI_Txt As String) As List(Of String)
         Using f As New FRM_F24_001()
             f.Show()
             Application.DoEvents()
-            '未転記分・伝票日付 2099/12/01～2099/12/31・売上を伝票転記、摘要は伝票摘要
             Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd_Fr").Text = "20991201"
             Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd_To").Text = "20991231"
             Ctl(Of ComboBox)(f, "cboUriTenkiKbn").SelectedIndex = 1
             Ctl(Of ComboBox)(f, "cboUriTekiyou").SelectedIndex = 2
-            Ctl(Of TextBox)(f, "txtFilePath").Text = txt
-            Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
+            Ctl(Of TextBox)(f, "txtFilePath").Text = PI_Txt
+            Return WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
                 Sub(texts)
                     Dim sw As Stopwatch = Stopwatch.StartNew()
                     Do While texts.Count = 0 AndAlso sw.Elapsed.TotalSeconds < 60
@@ -84,8 +82,13 @@ Public Class F24Tests
                         Threading.Thread.Sleep(20)
                     Loop
                 End Sub)
-            Assert.Contains(msgs, Function(s) s IsNot Nothing AndAlso s.Contains("仕訳作成処理を完了しました。"))
         End Using
+    End Function
+
+    <Fact>
+    Public Sub F5_WritesTheJournalTextAndMarksTheSlipTransferred()
+        Dim txt As String = Path.Combine(m_dir, "daijin.txt")
+        Assert.Contains(RunF5(txt), Function(s) s IsNot Nothing AndAlso s.Contains("仕訳作成処理を完了しました。"))
         '仕訳テキスト：1 行、2099/12/01・借方 135（補助 = 得意先の 701）・貸方 500・金額 11000／10000・消費税 191 と 1000
         Dim lines As String() = File.ReadAllLines(txt)
         Assert.Single(lines)
@@ -113,23 +116,7 @@ Public Class F24Tests
     Public Sub F5_DoublesAQuoteInTheSummary()
         Sql("UPDATE D11_URI_HD SET TEKI_NM1 = @t WHERE KAISYA_CD = @kai AND DATA_NO = @no", New SqlParameter("@t", "Z3""TEKI"), New SqlParameter("@no", C_DATA_NO))
         Dim txt As String = Path.Combine(m_dir, "daijin.txt")
-        Using f As New FRM_F24_001()
-            f.Show()
-            Application.DoEvents()
-            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd_Fr").Text = "20991201"
-            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmd_To").Text = "20991231"
-            Ctl(Of ComboBox)(f, "cboUriTenkiKbn").SelectedIndex = 1
-            Ctl(Of ComboBox)(f, "cboUriTekiyou").SelectedIndex = 2
-            Ctl(Of TextBox)(f, "txtFilePath").Text = txt
-            WithMessages(f, Sub() Invoke(f, "SubF5Syori"),
-                Sub(texts)
-                    Dim sw As Stopwatch = Stopwatch.StartNew()
-                    Do While texts.Count = 0 AndAlso sw.Elapsed.TotalSeconds < 60
-                        Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    Loop
-                End Sub)
-        End Using
+        RunF5(txt)
         Assert.Contains(",""Z3""""TEKI"",", File.ReadAllLines(txt).Single())
     End Sub
 
