@@ -298,7 +298,7 @@ Public Class CLS_D06_Jyu
             End If
 
             If .SeqskCd <> "" Then
-                strSql.AppendLine(" TK.SEQSK_CD = '" & Com06.Com06_ForSql(.SeqskCd, False) & "' AND ")
+                strSql.AppendLine(" JH.TOKSK_CD IN (SELECT TOKSK_CD FROM M32_TOKSK WHERE SEQSK_CD = '" & Com06.Com06_ForSql(.SeqskCd, False) & "' AND KAISYA_CD = JH.KAISYA_CD) AND ")
             End If
 
             If .TokskCd <> "" Then
@@ -878,7 +878,6 @@ Public Class CLS_D06_Jyu
             stcBdWork.TRK_YMD = CType(PI_dr("Bd_TRK_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             stcBdWork.MNT_YMD = CType(PI_dr("Bd_MNT_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             stcBdWork.CHG_YMD = CType(PI_dr("Bd_CHG_YMD"), Date).ToString("yyyy/MM/dd HH:mm:ss", System.Globalization.DateTimeFormatInfo.InvariantInfo)
-            stcBdWork.CHG_YMD = CType(PI_dr("Bd_CHG_YMD"), String).Trim
 
             stcBdWork.INPMAN = CType(PI_dr("Bd_INPMAN"), String).Trim
             stcBdWork.CNTER = CType(PI_dr("Bd_CNTER"), Integer)
