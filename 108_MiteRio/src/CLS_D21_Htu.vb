@@ -538,6 +538,9 @@ Public Class CLS_D21_Htu
             SB_W.AppendLine("   D23.HDATA_NO = HB.HDATA_NO AND ")
             SB_W.AppendLine("   D23.HMEI_SEQ = HB.HMEI_SEQ AND ")
             SB_W.AppendLine("   D23.KAISYA_CD = '" & gstrKaiCd & "' ")
+            SB_W.AppendLine(" LEFT JOIN M42_SIRSK AS SR ON ")
+            SB_W.AppendLine("   SR.SIRSK_CD= HH.SIRSK_CD AND ")
+            SB_W.AppendLine("   SR.KAISYA_CD = HH.KAISYA_CD ")
             SB_W.AppendLine("WHERE ")
             SB_W.AppendLine(WW_SqlJoken)
             SB_W.AppendLine("GROUP BY ")
@@ -639,6 +642,8 @@ Public Class CLS_D21_Htu
     End Sub
 
     Private Sub SetToStructBd(ByRef PI_dr As DataRow, ByRef PO_Struct As CLS_D21_Htu.gtypHtuHd)
+
+        If IsDBNull(PI_dr("HMEI_SEQ")) Then Exit Sub
 
         Dim WW_Struct_Bd As New CLS_D21_Htu.gtypHtuBd
         WW_Struct_Bd.Initialize()
