@@ -231,11 +231,11 @@ Partial Public Class FRM_FK03_HTU_MEI
             ' If the active view is the header sheet, the target is the child of its active row,
             ' which may be Nothing. Otherwise the active view is a child, and its ParentRowIndex
             ' gives the order row.
-            If spd1.GetRootWorkbook().GetSheetView().Parent Is Nothing Then
+            If spd1.GetRootWorkbook().GetActiveWorkbook().GetSheetView().Parent Is Nothing Then
                 vw = spd1_Main.GetChildView(spd1_Main.ActiveRowIndex, 0)
                 nRow = spd1_Main.ActiveRowIndex
             Else
-                vw = spd1.GetRootWorkbook().GetSheetView()
+                vw = spd1.GetRootWorkbook().GetActiveWorkbook().GetSheetView()
                 nRow = vw.ParentRowIndex
             End If
             ' State changes only when the target differs. The header's active row is kept in step
