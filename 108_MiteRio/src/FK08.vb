@@ -184,10 +184,10 @@ Public Module FK08
             Me.Rows(rowIdUri.HURI_TNK).IsVisible = True
             Me.Rows(rowIdUri.HURI_TNK).IsVisible = True
 
-            ' This row is visible from the start, and ShowUriTnkBox fills its price only when an
-            ' M54 row exists.
+            ' This row is hidden at the start, and ShowUriTnkBox shows it and fills its price only
+            ' when an M54 row exists.
             Me.Rows(rowIdUri.T_H_TNK).Title = "得意先別単価"
-            Me.Rows(rowIdUri.T_H_TNK).IsVisible = True
+            Me.Rows(rowIdUri.T_H_TNK).IsVisible = False
 
             ' Tier rows stay hidden until ShowUriTnkBox finds an M56 row for them.
             Me.Rows(rowIdUri.T_H_SUR_TNK).Initialize()
@@ -2813,9 +2813,7 @@ LABEL_END:
                     Case Else   '数量単価
                         With m_FK08Info.Rows(rowIdSir_Gai.HURI_TNK)
                             .TrkTnk.Kin = l_TukaSirTnk.URI_SUR_TNK
-                            ' This single row is rounded with Com07_RoundKbn.UpDown instead of the
-                            ' caller's KNG_HSU_FL. Every other row in this dialog uses KNG_HSU_FL.
-                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, PI_TankaSyosuKeta, Com07.Com07_RoundKbn.UpDown, False)
+                            .TrkTnk.Kin = COM07_RoundDecimal(.TrkTnk.Kin, PI_TankaSyosuKeta, PI_SirTnkArg.KNG_HSU_FL, False)
                             .TrkTnk.IsUseKakeRate = l_UseKakeRate
                             .TrkTnk.CanSelect = True
                         End With
