@@ -489,7 +489,9 @@ Partial Public Class FRM_D31_001
 
                 Case 16  'JUR
                     SpdComm.SetCellValue_Decimal(spd1_Main, Wrow + m_SpdInfo.Fld(16).Dan, m_SpdInfo.Fld(16).Retu, WInteger, WUpdateSpdF)
-                    SpdInput_On_Jur(Wrow, True)
+                    If WUpdateSpdF Then
+                        SpdInput_On_Jur(Wrow, True)
+                    End If
 
                 Case 15  '_SUR
                     SpdComm.SetCellValue_Decimal(spd1_Main, Wrow + m_SpdInfo.Fld(15).Dan, m_SpdInfo.Fld(15).Retu, WInteger, WUpdateSpdF)
