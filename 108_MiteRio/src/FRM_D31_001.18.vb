@@ -242,6 +242,7 @@ Partial Public Class FRM_D31_001
                             '------------------------------------------------------------------------------------------
                             ' 金額の再計算
                             '------------------------------------------------------------------------------------------
+                            SirBdData.JUR = PI_JyuData.Bd(i).JUR               '// 重量
                             If m_Target.TUKA_CD = "JPY" Then
 
                                 ' With this setting on, every goods line takes the order's
@@ -290,7 +291,6 @@ Partial Public Class FRM_D31_001
 
                             End If
 
-                            SirBdData.JUR = PI_JyuData.Bd(i).JUR               '// 重量
                             SirBdData.IKKATUZEI = 0            '// 一括税
 
                             ' Line tax is computed from KIN with the slip's TAX_PROC_FL and the
