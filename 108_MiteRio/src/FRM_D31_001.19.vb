@@ -270,6 +270,7 @@ Partial Public Class FRM_D31_001
                             ' and received 4 gives 6.
                             SirBd.SUR = SirBd.HtuSur - SirBd.NyuukaSur_Other  '数量
                             SirBd.CASE_SUR = PI_HtuData.Bd(L).CASE_SUR 'Case数量
+                            SirBd.JUR = SirBd.HtuJur - SirBd.NyuukaJur_Other  '重量
 
                             If m_Target.TUKA_CD = "JPY" Then
                                 '(コピー元が)国内取引の場合
@@ -304,7 +305,6 @@ Partial Public Class FRM_D31_001
                                 SirBd.KIN = CDec(Com07.COM07_RoundDecimal(SirBd.GAI_KIN * PO_SirData.RATE, 0, CType(m_Sirsk.KNG_HSU_FL, Com07.Com07_RoundKbn), False)) '金額(小数0桁)
 
                             End If
-                            SirBd.JUR = SirBd.HtuJur - SirBd.NyuukaJur_Other  '重量
 
                             SirBd.IKKATUZEI = 0     '一括税
 
