@@ -122,9 +122,9 @@ Partial Public Class FRM_D31_001
                 If (PI_Bd(Row).G_TANKA_FL = "K") Then
                     ' The same unit-price cell takes JUR_HAIFU_TANKA when G_TANKA_FL is "K", and
                     ' HAIFU_TANKA for every other flag.
-                    SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(C_HD_PANEL_HEIGHT).Dan, wkSpdInfo.Fld(C_HD_PANEL_HEIGHT).Retu, PI_Bd(Row).JUR_HAIFU_TANKA, False)
+                    SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(21).Dan, wkSpdInfo.Fld(21).Retu, PI_Bd(Row).JUR_HAIFU_TANKA, False)
                 Else
-                    SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(C_HD_PANEL_HEIGHT).Dan, wkSpdInfo.Fld(C_HD_PANEL_HEIGHT).Retu, PI_Bd(Row).HAIFU_TANKA, False)
+                    SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(21).Dan, wkSpdInfo.Fld(21).Retu, PI_Bd(Row).HAIFU_TANKA, False)
                 End If
                 '2021.03.16 No17 明瞭会計端数処理対応 END
                 SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(22).Dan, wkSpdInfo.Fld(22).Retu, PI_Bd(Row).TANKA, False)
