@@ -340,10 +340,12 @@ Partial Public Class FRM_D31_001
                & stFrame.GetMethod.Name
 
         Finally
-            ' Unlike the other calculations, overflow here sets no message. The weight silently
-            ' becomes 0, and only an unexpected exception is shown.
+            ' As in the other calculations, overflow forces the weight to 0 and shows the
+            ' overflow message.
             If WarningFlg = True Then
                 wkJur = CDec(0)
+                sMSG = "重量の自動計算でオーバーフローしました。" & vbCrLf & _
+                       "数量、単位重量を再入力して下さい。"
             End If
 
             If sMSG <> "" Then
