@@ -306,8 +306,12 @@ Partial Public Class FRM_D31_001
                                             End If
                                         Else
                                             '現金：計上科目
-                                            udtSirBd.ZEIOFF -= g_TotalByZeirit(i).HasuuZei
-                                            udtSirBd.ZEI += g_TotalByZeirit(i).HasuuZei
+                                            If blnKake_first = False Then
+                                                udtSirBd.ZEIOFF -= g_TotalByZeirit(i).HasuuZei
+                                                udtSirBd.ZEI += g_TotalByZeirit(i).HasuuZei
+                                                blnKake_first = True
+                                                blnSyokeihi_first = True
+                                            End If
                                             udtSirBd.IKKATUZEI = udtSirBd.ZEI
 
                                         End If
