@@ -135,6 +135,7 @@ Partial Public Class FRM_D31_001
                                                    , C_GAMEN_NAME _
                                                    , System.Windows.Forms.MessageBoxButtons.OK _
                                                    , System.Windows.Forms.MessageBoxIcon.Exclamation)
+                    strErrMsg = ""
 
                   End If
 
