@@ -67,12 +67,12 @@ Partial Public Class FRM_D31_001
             If m_Target.TUKA_CD = "JPY" Then
                 Call SpdComm.SetCellValue_Decimal(spd1_Main, m_SpdInfo.Fld(22).Dan + PI_FirstRow, m_SpdInfo.Fld(22).Retu, WK_Tanka, False)
 
-                SpdInput_On_Tanka(PI_FirstRow)
+                SpdInput_On_Tanka(PI_FirstRow, PI_RefreshTotal)
 
             Else
                 Call SpdComm.SetCellValue_Decimal(spd1_Main, m_SpdInfo.Fld(19).Dan + PI_FirstRow, m_SpdInfo.Fld(19).Retu, WK_GaiTanka, False)
 
-                SpdInput_On_GaiTanka(PI_FirstRow)
+                SpdInput_On_GaiTanka(PI_FirstRow, PI_RefreshTotal)
 
             End If
 
