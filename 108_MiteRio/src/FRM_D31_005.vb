@@ -79,7 +79,7 @@ Public Class FRM_D31_005
     Private m_SpdMouseDownFlg As Boolean = False    'スプレッドにマウスダウンしたか
     ''' <summary>
     ''' Running total of lump-sum taxes, tested against ±99,999,999,999 before OK writes back.
-    ''' SetSpdFromList seeds it and CellUpdateFromEditor adds to it.
+    ''' SetSpdFromList seeds it and CellUpdateFromEditor recomputes it.
     ''' </summary>
     Private m_nOverFlow As Decimal = 0
 
@@ -1400,10 +1400,11 @@ Public Class FRM_D31_005
                     With m_SpdInfo.Fld(fldId.GENKIN_IKKATUZEI)
                         SpdComm.SetCellValue_Decimal(spd1_Main, intRowStt + .Dan, .Retu, ZeiOffVal, autoSyoukei)
                     End With
+                    m_nOverFlow = 0
 
                     ' Visits the first sheet row of every record, from 0 to RowCount - DanSuu in
                     ' steps of DanSuu. With DanSuu 1 and 3 rows this reads rows 0, 1 and 2. Each
-                    ' row's lump-sum tax is added onto m_nOverFlow, the figure SubOkSyori tests
+                    ' row's lump-sum tax is summed into m_nOverFlow, the figure SubOkSyori tests
                     ' before writing back.
                     For ix As Integer = 0 To spd1_Main.RowCount - 1 - m_SpdInfo.DanSuu + 1 Step m_SpdInfo.DanSuu
                         Dim dblIkatuZei As Decimal = 0
@@ -1428,6 +1429,7 @@ Public Class FRM_D31_005
                     With m_SpdInfo.Fld(fldId.KAIK_IKKATUZEI)
                         SpdComm.SetCellValue_Decimal(Me.spd1_Main, intRowStt + .Dan, .Retu, ZeiOffVal, autoSyoukei)
                     End With
+                    m_nOverFlow = 0
 
                     For ix As Integer = 0 To spd1_Main.RowCount - 1 - m_SpdInfo.DanSuu + 1 Step m_SpdInfo.DanSuu
                         Dim dblIkatuZei As Decimal = 0
@@ -1449,6 +1451,7 @@ Public Class FRM_D31_005
                     With m_SpdInfo.Fld(fldId.MIHA_IKKATUZEI)
                         SpdComm.SetCellValue_Decimal(Me.spd1_Main, intRowStt + .Dan, .Retu, ZeiOffVal, autoSyoukei)
                     End With
+                    m_nOverFlow = 0
 
                     For ix As Integer = 0 To spd1_Main.RowCount - 1 - m_SpdInfo.DanSuu + 1 Step m_SpdInfo.DanSuu
                         Dim dblIkatuZei As Decimal = 0
