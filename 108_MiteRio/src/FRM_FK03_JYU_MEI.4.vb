@@ -103,6 +103,7 @@ Partial Public Class FRM_FK03_JYU_MEI
             iRtn = C_NORMAL
 
         Catch ex As Exception
+            iRtn = -255
             ' Frame 0 of a new StackTrace is the current method, so the message names this
             ' function.
             Dim st As StackFrame = New StackTrace().GetFrame(0)
