@@ -106,7 +106,7 @@ Partial Public Class FRM_FK03_JYU_MEI
             If spd1_Main.RowCount > 0 Then
                 With spd1_Main
                     ' 「確定」「抹消」処理後の再表示でない場合
-                    If Not (m_RefreshOnly_On_Knsk) OrElse m_nHdSelectRow < 0 Then
+                    If Not (m_RefreshOnly_On_Knsk) OrElse m_nHdSelectRow < 0 OrElse m_nHdSelectRow >= .RowCount Then
                         m_nHdSelectRow = 0 ' 先頭行
                     End If
 
