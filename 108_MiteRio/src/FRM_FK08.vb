@@ -237,7 +237,7 @@ EndRtn:
             txtTkaKakeRate.Visible = True
             lblTkaKakeRate_Per.Visible = True
             '掛率計算
-            nTankaWk = (m_nSelTnk * txtTkaKakeRate.Value.Value / 100)
+            nTankaWk = (m_nSelTnk * txtTkaKakeRate.Value.GetValueOrDefault() / 100)
             '四捨五入処理
             nTankaWk = CType(Com07.COM07_RoundDecimal(nTankaWk, m_nSyosuKeta, CType(FK08.m_FK08Info.KNG_HSU_FL, Com07.Com07_RoundKbn), False), Decimal)
           Else
@@ -278,7 +278,7 @@ EndRtn:
     If txtTkaKakeRate.Visible = True Then
       ' The rate is a percentage, so price × rate / 100. Example: 1000 at rate 85 gives 850; rate
       ' 0 gives 0. It is then rounded to m_nSyosuKeta digits using the rounding flag KNG_HSU_FL.
-      nTankaWk = (m_nSelTnk * txtTkaKakeRate.Value.Value / 100)
+      nTankaWk = (m_nSelTnk * txtTkaKakeRate.Value.GetValueOrDefault() / 100)
       '四捨五入処理
       nTankaWk = CType(Com07.COM07_RoundDecimal(nTankaWk, m_nSyosuKeta, CType(FK08.m_FK08Info.KNG_HSU_FL, Com07.Com07_RoundKbn), False), Decimal)
       '採用単価設定
@@ -350,7 +350,7 @@ EndRtn:
   ''' <param name="PO_ErrMsg"></param>
   ''' <returns></returns>
   Private Function SpdDataSetting(ByRef PO_ErrMsg As String) As Integer
-    Dim nResult As Integer
+    Dim nResult As Integer = -255
     Try
       PO_ErrMsg = ""
       'スプレッド表示更新開始
@@ -399,6 +399,7 @@ EndRtn:
       ' and the OK button state match the initial selection before any user input.
       Dim leavecell As New FarPoint.Win.Spread.LeaveCellEventArgs(Nothing, 0, 0, FK08.m_FK08Info.InitRowIdx, FK08.m_FK08Info.InitColIdx)
       spd1_LeaveCell(sender:=spd1, e:=leavecell)
+      nResult = 0
 
     Catch ex As Exception
       Dim objStackTrace As StackTrace = New StackTrace()
