@@ -440,7 +440,7 @@ Public Class FRM_FK13_LOT
 
             With FK13Lot.m_SansyoInfo
                 ' IsSelected and SelLot are filled before the expiry question. If the user answers
-                ' No, they still hold this lot while the dialog stays open.
+                ' No, IsSelected is cleared again while the dialog stays open.
                 .IsSelected = True
 
                 With .SelLot
@@ -487,6 +487,7 @@ Public Class FRM_FK13_LOT
                                            MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
                             ' No is the default button. Answering No leaves the dialog open for
                             ' another choice.
+                            FK13Lot.m_SansyoInfo.IsSelected = False
                             Exit Sub
                         End If
                     End If
