@@ -153,9 +153,9 @@ Partial Public Class FRM_FK03_HTU_MEI
             If spd1_Main.RowCount > 0 Then
                 With spd1_Main
 
-                    ' The previous header row is kept only on a refresh. A new search, or a
-                    ' negative index, starts at row 0.
-                    If (m_RefreshOnly_On_Knsk = False) OrElse (m_nHdSelectRow < 0) Then
+                    ' The previous header row is kept only on a refresh. A new search, or an
+                    ' index outside the reloaded rows, starts at row 0.
+                    If (m_RefreshOnly_On_Knsk = False) OrElse (m_nHdSelectRow < 0) OrElse (m_nHdSelectRow >= .RowCount) Then
                         m_nHdSelectRow = 0
                     End If
                     .SetActiveCell(m_nHdSelectRow, fldIdHd.HTU_NO)
