@@ -510,7 +510,7 @@ Partial Public Class CLS_D11_Uri
             If wkItem.Length >= 2 AndAlso wkItem.StartsWith("'") AndAlso wkItem.EndsWith("'") Then
                 wkItem = wkItem.Substring(1, wkItem.Length - 2).Replace("''", "'")
             ElseIf wkItem.Length > 0 AndAlso wkItem.Trim("0123456789".ToCharArray()).Length = 0 Then
-                wkItems.Add(wkItem)
+                wkItems.Add("'" & wkItem & "'")
                 Continue For
             End If
             wkItems.Add("'" & wkItem.Replace("'", "''") & "'")
