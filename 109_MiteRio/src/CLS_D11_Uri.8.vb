@@ -163,7 +163,7 @@ Partial Public Class CLS_D11_Uri
             ' Rows are matched by sales data number, detail SEQ and company code.
             Sql = Sql & " URI_DATA_NO = " & PI_UriDataNo & " AND "
             Sql = Sql & " MEI_SEQ = " & PI_UriMeiSeq & " AND "
-            Sql = Sql & " KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+            Sql = Sql & " KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             '更新実行
             intErr = m_Com01.RunSql(Sql, iRecCnt)
