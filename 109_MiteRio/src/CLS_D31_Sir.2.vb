@@ -134,10 +134,16 @@ Partial Public Class CLS_D31_Sir
 
             '伝票区分 検索指定
             If .DenkuCd <> "" Then
+                Dim strDenkuCd As String
                 If IsNumeric(.DenkuCd) = True Then
-                    strSql.AppendLine(" SB.DENKU_CD = " & CInt(.DenkuCd) & " AND ")
+                    strDenkuCd = CStr(CInt(.DenkuCd))
                 Else
-                    strSql.AppendLine(" SB.DENKU_CD = '" & Replace(.DenkuCd, "'", "''") & "' AND ")
+                    strDenkuCd = "'" & Replace(.DenkuCd, "'", "''") & "'"
+                End If
+                If PI_GetHdOnly = True Then
+                    strSql.AppendLine(" EXISTS (SELECT * FROM D32_SIR_BD AS SB2 WHERE SB2.DATA_NO = SH.DATA_NO AND SB2.KAISYA_CD = SH.KAISYA_CD AND SB2.DENKU_CD = " & strDenkuCd & ") AND ")
+                Else
+                    strSql.AppendLine(" SB.DENKU_CD = " & strDenkuCd & " AND ")
                 End If
             End If
 
