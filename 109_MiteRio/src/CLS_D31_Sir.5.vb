@@ -483,6 +483,7 @@ Exit_Function:
                 '仕入ボディＴＢＬ
                 For intRow As Integer = 0 To PI_HdStruct.Bd.Count - 1
                     Ret = Update_D32_SIR_BD(PI_HdStruct.KAISYA_CD, PI_HdStruct.DATA_NO, PI_HdStruct.Bd(intRow), PI_MntYmd, PO_ErrMsg)
+                    If Ret <> 0 Then GoTo Exit_Function
                 Next intRow
             End If
             If Ret <> 0 Then GoTo Exit_Function
