@@ -589,8 +589,8 @@ Partial Public Class CLS_D31_Sir
             strSql &= "WHERE "
             strSql &= " HNR.HDATA_NO = " & PI_HDataNo & " AND"
             strSql &= " HNR.HMEI_SEQ = " & PI_HMeiSeq & " AND"
-            ' The company filter takes FK01.gstrKaiCd, not PI_KaisyaCd.
-            strSql &= " HNR.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' "
+            ' The company filter takes PI_KaisyaCd.
+            strSql &= " HNR.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             rstSel = New DataSet
             ' This query runs through FK01.gcnnMain, not m_Com01.
