@@ -61,7 +61,7 @@ Partial Public Class CLS_D31_Sir
             strSQL = strSQL & "WHERE "
             strSQL = strSQL & " SIR_DATA_NO = " & CStr(PI_SirDataNo) & " AND "
             strSQL = strSQL & " MEI_SEQ = " & CStr(PI_SirMeiSeq) & " AND "
-            strSQL = strSQL & " KAISYA_CD = '" & gstrKaiCd & "' "
+            strSQL = strSQL & " KAISYA_CD = '" & PI_KaisyaCd & "' "
 
             'SQLの実行
             U_Err = m_Com01.RunSql(strSQL, U_Cnt)
