@@ -672,6 +672,7 @@ Public Class CLS_M23_Kaisyu
             SQL.AppendLine("WHERE ")
             SQL.AppendLine(" KAISYU_CD = '" & Com06_ForSql(PI_Cd, False) & "' AND ")
             SQL.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
+            SQL.AppendLine(" ORDER BY LINE_NO ")
 
             ds = New DataSet
             Ret = m_Com01.ExecuteAdapter(SQL.ToString(), ds, "")
