@@ -345,9 +345,9 @@ ExitFunction:
                 Exit Try
             End If
 
-            ' The lock selects children by SIHSK_CD, but the UPDATE below selects them by CD. The
-            ' locked rows are the updated rows only when the parent's SIHSK_CD equals its own CD.
-            iLockChildRec = FncLockChildRec(PI_Struct.SIHSK_CD, PO_ErrMsg)
+            ' The lock and the UPDATE below both select children by the parent's own CD, so the
+            ' locked rows are the updated rows.
+            iLockChildRec = FncLockChildRec(PI_Struct.CD, PO_ErrMsg)
 
             'ロック出来ていない場合は抜ける
             If iLockChildRec = 15 Then
