@@ -596,7 +596,7 @@ Partial Public Class CLS_M42_Sirsk
                         If PI_Struct.SIME_YMD2 = 0 Then PI_Struct.KAISYU_CD2 = ""
                         If (PI_Struct.SIME_YMD3 < 0 Or PI_Struct.SIME_YMD3 > 27) And PI_Struct.SIME_YMD3 <> 99 Then
                             u = New MstDef.gtypMstErrCheck
-                            u.SetValue("SIME_YMD2", "月締の場合、締日３は 0～27または99 のみ設定可能です")
+                            u.SetValue("SIME_YMD3", "月締の場合、締日３は 0～27または99 のみ設定可能です")
                             oBuf.Add(u)
                         End If
                         If PI_Struct.SIME_YMD3 = 0 Then PI_Struct.KAISYU_CD3 = ""
