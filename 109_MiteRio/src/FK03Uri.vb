@@ -749,7 +749,7 @@ Public Module FK03Uri
     End Function
     ''' <summary>
     ''' Column names must match the aliases MakeSqlRead_FK03Uri produces. CStr on a DBNull throws,
-    ''' so a NULL in any text column read here ends the caller's read with an error. Initialize runs
+    ''' so a NULL in any text column read here with CStr ends the caller's read with an error. Initialize runs
     ''' first, so fields not read here keep their defaults.
     ''' </summary>
     Public Sub SetToStruct(ByRef PI_dr As DataRow, ByRef PO_Struct As gtypFK03Uri)
@@ -768,6 +768,9 @@ Public Module FK03Uri
         PO_Struct.KENMEI = CStr(PI_dr("KENMEI")).Trim
         PO_Struct.NOUNYU_NM1 = CStr(PI_dr("NOUNYU_NM1")).Trim
         PO_Struct.MEMO = CStr(PI_dr("MEMO")).Trim
+        PO_Struct.TUKA_CD = PI_dr("TUKA_CD").ToString.Trim
+        PO_Struct.SHIP_VIA = PI_dr("SHIP_VIA").ToString.Trim
+        PO_Struct.VESSEL_NAME = PI_dr("VESSEL_NAME").ToString.Trim
         PO_Struct.LOG_FL = CType(PI_dr("LOG_FL"), FKDef.genmLogKbn)
     End Sub
 End Module
