@@ -1334,7 +1334,7 @@ Module FK07
                     .KAZEI_RM = CStr(DR.Item("KAZEI_RM")).Trim
                     .ZEIRIT_KBN = CType(CInt(DR.Item("ZEIRIT_KBN")), FKDef.genmZeiRitKbn)
                     .SIYO_KBN = CType(CInt(DR.Item("SIYO_KBN")), FKDef.genmSiyoKbn)
-                    .MinSEKOU = CStr(DR.Item("MinSEKOU"))
+                    .MinSEKOU = If(IsDBNull(DR.Item("MinSEKOU")), "", CStr(DR.Item("MinSEKOU")))
                     .HUKBN = CInt(DR("HUKBN"))
 
                     If PO_CboBox IsNot Nothing Then
