@@ -490,8 +490,6 @@ Partial Public Class FRM_D33_001
                     .UtiKaikKin_for_KesaiYoteiData = .GokeiKin_for_KesaiYoteiData
                     .UtiMihaKin_for_KesaiYoteiData = 0
 
-                    .GokeiKin_for_KesaiYoteiData += txtZei.Value + txtZei2.Value + txtZei3.Value
-
                     .KaisyuMstRec.Initialize()
                     '-- 都度締めで計上済みの場合、決済予定データを作成
                     ret = m_clsKaisyu.GetOneKaisyu(m_sKaisyuCd, _
