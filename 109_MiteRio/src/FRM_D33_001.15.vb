@@ -299,15 +299,15 @@ Partial Public Class FRM_D33_001
 
             '消費税額がある場合は税区分で税率は0でないことを確認
             '消費税額がないときにメッセージ表示
-            If txtZei.Value.Value <> 0 And FK14_GetZeirit(m_KazeiAll, cboKazei.SelectedItem.Tag, txtDenYmd.Text) = 0 Then
+            If txtZei.Value.Value <> 0 AndAlso FK14_GetZeirit(m_KazeiAll, cboKazei.SelectedItem.Tag, txtDenYmd.Text) = 0 Then
                 PO_FocusCtl = cboKazei : PO_ErrMsg = "税率が0になる税区分は選択できません。"
                 GoTo PROC_EXIT
             End If
-            If txtZei2.Value.Value <> 0 And FK14_GetZeirit(m_KazeiAll, cboKazei2.SelectedItem.Tag, txtDenYmd.Text) = 0 Then
+            If txtZei2.Value.Value <> 0 AndAlso FK14_GetZeirit(m_KazeiAll, cboKazei2.SelectedItem.Tag, txtDenYmd.Text) = 0 Then
                 PO_FocusCtl = cboKazei2 : PO_ErrMsg = "税率が0になる税区分は選択できません。"
                 GoTo PROC_EXIT
             End If
-            If txtZei3.Value.Value <> 0 And FK14_GetZeirit(m_KazeiAll, cboKazei3.SelectedItem.Tag, txtDenYmd.Text) = 0 Then
+            If txtZei3.Value.Value <> 0 AndAlso FK14_GetZeirit(m_KazeiAll, cboKazei3.SelectedItem.Tag, txtDenYmd.Text) = 0 Then
                 PO_FocusCtl = cboKazei3 : PO_ErrMsg = "税率が0になる税区分は選択できません。"
                 GoTo PROC_EXIT
             End If
