@@ -130,7 +130,7 @@ Partial Public Class FRM_D33_001
                 If radHaifu_Sir.Checked Then
                     cntlDest = radHaifu_Sir
                 Else
-                    cntlDest = radHaifu_Sir
+                    cntlDest = radHaifu_Uri
                 End If
             End If
 
