@@ -1112,7 +1112,7 @@ Partial Class FRM_D33_001
         Me.txtHinCd_8.orgNeedValidCheck = True
         Me.txtHinCd_8.orgNeedZaikoYou = False
         Me.txtHinCd_8.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd_8.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtHinCd_8.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_8.Size = New System.Drawing.Size(120, 19)
         Me.txtHinCd_8.TabIndex = 35
         '
@@ -1139,7 +1139,7 @@ Partial Class FRM_D33_001
         Me.txtHinCd_7.orgNeedValidCheck = True
         Me.txtHinCd_7.orgNeedZaikoYou = False
         Me.txtHinCd_7.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd_7.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtHinCd_7.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_7.Size = New System.Drawing.Size(120, 19)
         Me.txtHinCd_7.TabIndex = 30
         '
@@ -1185,7 +1185,7 @@ Partial Class FRM_D33_001
         Me.txtHinCd_6.orgNeedValidCheck = True
         Me.txtHinCd_6.orgNeedZaikoYou = False
         Me.txtHinCd_6.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd_6.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtHinCd_6.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_6.Size = New System.Drawing.Size(120, 19)
         Me.txtHinCd_6.TabIndex = 25
         '
@@ -1231,7 +1231,7 @@ Partial Class FRM_D33_001
         Me.txtHinCd_5.orgNeedValidCheck = True
         Me.txtHinCd_5.orgNeedZaikoYou = False
         Me.txtHinCd_5.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd_5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtHinCd_5.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_5.Size = New System.Drawing.Size(120, 19)
         Me.txtHinCd_5.TabIndex = 20
         '
@@ -1277,7 +1277,7 @@ Partial Class FRM_D33_001
         Me.txtHinCd_4.orgNeedValidCheck = True
         Me.txtHinCd_4.orgNeedZaikoYou = False
         Me.txtHinCd_4.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd_4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtHinCd_4.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_4.Size = New System.Drawing.Size(120, 19)
         Me.txtHinCd_4.TabIndex = 15
         '
@@ -1323,7 +1323,7 @@ Partial Class FRM_D33_001
         Me.txtHinCd_3.orgNeedValidCheck = True
         Me.txtHinCd_3.orgNeedZaikoYou = False
         Me.txtHinCd_3.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd_3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtHinCd_3.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_3.Size = New System.Drawing.Size(120, 19)
         Me.txtHinCd_3.TabIndex = 10
         '
@@ -1405,7 +1405,7 @@ Partial Class FRM_D33_001
         Me.txtHinCd_2.orgNeedValidCheck = True
         Me.txtHinCd_2.orgNeedZaikoYou = False
         Me.txtHinCd_2.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtHinCd_2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtHinCd_2.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Hin
         Me.txtHinCd_2.Size = New System.Drawing.Size(120, 19)
         Me.txtHinCd_2.TabIndex = 5
         '
