@@ -707,6 +707,7 @@ Partial Public Class InventoryEntryForm
                                         Else
                                             l.LOT_RENBAN = 0
                                         End If
+                                        l.SELL_BY_YMD = strMyYmd_SellBy
                                         l.BIKOU = strBikou
                                         l.BIKOU2 = strBikou2
                                         l.LOT_IN_YMD = txtInYmd.Text
