@@ -168,10 +168,10 @@ Partial Public Class InventoryEntryForm
                                       r_tanka)
                 Else
                     ' Without irisu management, the price read from the row is re-signed by
-                    ' SUR_FUGO, not TANKA_FUGO. For example, 120 with SUR_FUGO -1 becomes -120.
+                    ' TANKA_FUGO. For example, 120 with TANKA_FUGO -1 becomes -120.
                     ' r_tanka is overwritten at the costing step below, so only the Fld(14) cell
                     ' keeps this value.
-                    r_tanka = Math.Abs(r_tanka) * m_Denku(r_denkuCount).SUR_FUGO
+                    r_tanka = Math.Abs(r_tanka) * m_Denku(r_denkuCount).TANKA_FUGO
                 End If
 
                 '単価金額の設定
