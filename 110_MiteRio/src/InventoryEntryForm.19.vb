@@ -216,10 +216,10 @@ Partial Public Class InventoryEntryForm
             '' 例外（未処理） MailKit.Security.SslHandshakeException: 証明書のバリデーション中にエラーが発生しました。
             ''   内部 1 = System.NotSupportedException: 証明書のバリデーション中にエラーが発生しました。
 
-            '' クライアント側の証明書検証を回避
+            '' クライアント側の証明書検証
             client.ServerCertificateValidationCallback = Function(s As Object,
              c As Security.Cryptography.X509Certificates.X509Certificate, h As Security.Cryptography.X509Certificates.X509Chain,
-             a As Net.Security.SslPolicyErrors) True '無条件でサーバ側の証明書を許可
+             a As Net.Security.SslPolicyErrors) a = Net.Security.SslPolicyErrors.None '検証エラーのない証明書のみ許可
 
             ' Smtpサーバに接続
             Select Case gunyMAIL_SECURITY
