@@ -120,6 +120,7 @@ Partial Public Class InventoryEntryForm
                 Exit Sub
             Else
                 mstStarted = True
+                MstProcess.Dispose()
             End If
 
             'バックグラウンドタスク実行
