@@ -301,6 +301,8 @@ Partial Public Class InventoryEntryForm
                 If CType(m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 Then
                     If CType(m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> GrapeCity.Win.Editors.ButtonVisibility.NotShown Then
                         CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                    Else
+                        CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                     End If
                 End If
             End If
