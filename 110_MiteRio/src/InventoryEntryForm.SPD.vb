@@ -134,12 +134,12 @@ Partial Public Class InventoryEntryForm
 
                     '総在庫内訳データセット
                     '現在の在庫数
-                    PO_GenZaiko.JituSur = SumRec.SUR
-                    PO_GenZaiko.JituJur = SumRec.JUR
+                    PO_GenZaiko.JituSur = ZaikoM.ST_KAZN_SUR + SumRec.SUR
+                    PO_GenZaiko.JituJur = ZaikoM.ST_KAZN_JUR + SumRec.JUR
                     '現在の有効在庫数
                     PO_GenZaiko.YukoSur = ZaikoM.ST_KAZN_SUR + SumRec.SUR - ZanSur
                     ' Opening 100, accumulation 30 and shortage 10 give available stock of 120.
-                    ' Current stock above is the accumulation alone, without the opening balance.
+                    ' Current stock above is the opening balance plus the accumulation.
                     PO_GenZaiko.YukoJur = ZaikoM.ST_KAZN_JUR + SumRec.JUR - ZanJur
 
                     RtnCode = 0
