@@ -62,10 +62,9 @@ Partial Public Class ProductionInputForm
                 Case "Ctl_GcColorNum"
                     With CType(m_curEditor, Ctl_GcColorNum)
                         bModified = .Modified
-                        ' This reads the editor's nullable Value directly. An empty numeric editor
-                        ' throws here, and the Catch turns that into a message with nothing
-                        ' written.
-                        decVal = .Value.Value
+                        ' This reads the editor's nullable Value. An empty numeric editor gives 0,
+                        ' so the cleared cell is written as 0.
+                        decVal = .Value.GetValueOrDefault()
                     End With
                 Case "Ctl_GcColorDate"
                     With CType(m_curEditor, Ctl_GcColorDate)
