@@ -633,8 +633,8 @@ Partial Public Class ProductionInputForm
 
                     End If
 
-                    PO_GenZaiko.JituSur = WW_Ruikei.SUR
-                    PO_GenZaiko.JituJur = WW_Ruikei.JUR
+                    PO_GenZaiko.JituSur = WW_Zaiko.ST_KAZN_SUR + WW_Ruikei.SUR
+                    PO_GenZaiko.JituJur = WW_Zaiko.ST_KAZN_JUR + WW_Ruikei.JUR
 
                     '有効在庫数の算出
                     PO_GenZaiko.YukoSur = WW_Zaiko.ST_KAZN_SUR + WW_Ruikei.SUR - WW_JyuZanSur
@@ -778,8 +778,7 @@ Partial Public Class ProductionInputForm
 
                     End If
 
-                    ' In this version the actual stock includes the opening balance. With the
-                    ' numbers from the lot version it is 100 + 25 = 125.
+                    ' The actual stock includes the opening balance, for example 100 + 25 = 125.
                     PO_GenZaiko.JituSur = WW_Zaiko.ST_KAZN_SUR + WW_Ruikei.SUR
                     PO_GenZaiko.JituJur = WW_Zaiko.ST_KAZN_JUR + WW_Ruikei.JUR
 
