@@ -216,15 +216,15 @@ Partial Public Class ProductionInputForm
                     Call SpdAddNewRow(spd1_Main.RowCount)
                 End If
 
-                ' This runs after the per-row delete-flag settings, so it overrides them. It
-                ' covers every display column from 0 on every row, including the blank entry row.
+                ' This runs after the per-row delete-flag settings and leaves them as set. It
+                ' covers every display column after the delete flag on every row, including the blank entry row.
                 If m_GamenKyoka.EditValue = False Then
                     '削除以外のセルをロック
                     With spd1_Main
                         ' The guard is needed because with no rows the range would end at row -1.
                         If .RowCount > 0 Then
-                            spd1_Main.Cells(0, 0, .RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1).Locked = True
-                            SpdComm.SetCellState(Me.spd1_Main, 0, 0, .RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1, SpdComm.genmCellState.UnEditable_Skip)
+                            spd1_Main.Cells(0, m_SpdInfo.Fld(0).Retu + 1, .RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1).Locked = True
+                            SpdComm.SetCellState(Me.spd1_Main, 0, m_SpdInfo.Fld(0).Retu + 1, .RowCount - 1, m_SpdInfo.ColCnt_Dsp - 1, SpdComm.genmCellState.UnEditable_Skip)
                         End If
                     End With
                 End If
