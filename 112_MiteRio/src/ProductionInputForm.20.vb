@@ -61,11 +61,11 @@ Partial Public Class ProductionInputForm
 
                 '規格
                 Call SetCellValue_String(spd1_Main, PI_FirstRow + .Fld(4).Dan, .Fld(4).Retu _
-                                , m_MeisaiInput_LotNo.KIKAKU, True)
+                                , m_MeisaiInput_LotNo.KIKAKU, UpdCellKik)
 
                 '単位名
                 Call SetCellValue_String(spd1_Main, PI_FirstRow + m_SpdInfo.Fld(13).Dan, m_SpdInfo.Fld(13).Retu _
-                                                    , m_MeisaiInput_LotNo.TANI_NM, UpdCellKik)
+                                                    , m_MeisaiInput_LotNo.TANI_NM, True)
 
             End With
 
