@@ -47,6 +47,7 @@ Partial Public Class ProductionInputForm
             ' "%26" made for "&" into "%2526".
             strBody = strBody.Replace("%", "%25")
             strBody = strBody.Replace("?", "%3F")
+            strBody = strBody.Replace("#", "%23")
             strBody = strBody.Replace("&", "%26")
             strBody = strBody.Replace(",", "%2C")
             strBody = strBody.Replace(";", "%3B")
