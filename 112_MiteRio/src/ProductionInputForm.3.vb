@@ -449,6 +449,8 @@ Partial Public Class ProductionInputForm
                     txtKanseihinCd_KeyDown(sender, eKey)
                 Case OrderNoBox.Name
                     txtJyuNo_KeyDown(sender, eKey)
+                Case OrderNoHeaderText.Name
+                    txtJyuNo_Hd_KeyDown(sender, eKey)
                 Case txtTanCd.Name
                     txtTanCd_KeyDown(sender, eKey)
                 Case txtSoukoRm.Name
