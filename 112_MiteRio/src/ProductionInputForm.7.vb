@@ -686,9 +686,9 @@ Exit_Function:
             Next
 
 
-            ' Top and Height are read from every Panel, including those hidden just above.
+            ' Top and Height are read only from Panels that are visible, so those hidden just above are skipped.
             For Each ctl In HeaderPanel.Controls
-                If ctl.GetType().Name = "Panel" Then
+                If ctl.GetType().Name = "Panel" AndAlso ctl.Visible = True Then
                     With ctl
 
                         'コントロールの下部に最も下に張り出したコントロールの底の位置を求める
