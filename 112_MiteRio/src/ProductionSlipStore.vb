@@ -1126,6 +1126,7 @@ TaiHi_RtnCode:
             PO_HdStruct2.KANSEIHIN_KNG_HSU_FL = PI_HdStruct1.KANSEIHIN_KNG_HSU_FL
             PO_HdStruct2.TAN_RM = PI_HdStruct1.TAN_RM
             PO_HdStruct2.JIGYOU_RM = PI_HdStruct1.JIGYOU_RM
+            PO_HdStruct2.INPMAN_RM = PI_HdStruct1.INPMAN_RM
             PO_HdStruct2.SOUKO_RM = PI_HdStruct1.SOUKO_RM
 
             PO_HdStruct2.Max_MEI_SEQ = PI_HdStruct1.Max_MEI_SEQ
@@ -3909,7 +3910,7 @@ TaiHi_RtnCode:
                 Case Com01Def.Com01Err.Ok, Com01Def.Com01Err.Inv
                     For i As Integer = 0 To ds.Tables("D62").Rows.Count - 1
 
-                        WK_ORG_LOT_RENBAN = WK_ORG_LOT_RENBAN & CStr(ds.Tables("D62").Rows(i).Item("ORG_LOT_RENBAN")).Trim()
+                        WK_ORG_LOT_RENBAN = WK_ORG_LOT_RENBAN & ds.Tables("D62").Rows(i).Item("ORG_LOT_RENBAN").ToString().Trim()
 
                     Next
                     SqlStr.Length = 0
