@@ -146,7 +146,10 @@ Public Class ShippingDetailForm
                                     m_iniKeyPrinterNm(i), _
                                     m_cboPrinter(i).SelectedItem.Text)
 
-                m_iniKeyInsatuOn(i) = "0"
+                Com05.Com05_IniSet(gstrMyPgIniFullPath, _
+                                    Replace(Me.Name, "002", "001"), _
+                                    m_iniKeyInsatuOn(i), _
+                                    If(m_chkInsatuOn(i).Checked, "1", "0"))
             Next
 
             Call OrderSlipQueries.WriteUnyo_Kyoyu()
