@@ -458,7 +458,7 @@ Partial Public Class CsvExportForm
                 Exit Try
             End If
 
-            If strErrMsg <> "" Then
+            If strErrMsg = "" Then
                 Me.DialogResult = DialogResult.OK
                 Me.Close()
             End If
