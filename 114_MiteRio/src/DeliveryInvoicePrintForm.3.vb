@@ -74,7 +74,7 @@ Partial Public Class DeliveryInvoicePrintForm
                         MessageBox.Show("WebReportデータベースに接続できません。" & vbCrLf & "アップロード処理はスキップします。", C_XLS_SHEET_NM_NOHIN, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
                     '2019.1.31 インヴォイス制度対応
-                    ElseIf MDL_FK30_WebReport.GetWRUser(CStr(m_dtDenpyo.Rows(0).Item("WR_USER_NAME")).Trim, strErrMsg) = 0 Then
+                    ElseIf m_dtDenpyo.Rows.Count > 0 AndAlso MDL_FK30_WebReport.GetWRUser(CStr(m_dtDenpyo.Rows(0).Item("WR_USER_NAME")).Trim, strErrMsg) = 0 Then
                         ' This is reached only when GetWRUser returns 0. Any other result skips
                         ' the upload question, leaves m_PriSkipFl unchanged, and falls through to
                         ' printing.
