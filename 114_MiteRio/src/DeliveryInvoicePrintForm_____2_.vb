@@ -605,19 +605,22 @@ Partial Public Class DeliveryInvoicePrintForm
                                 If WW_RtnSw <> 0 Then
                                     WW_TrSw = 1
                                 Else
-                                    ' The commit comes before the issued-flag update, so the
-                                    ' archive record stays even when UpdateFl_DEN_FL_WRUpload
-                                    ' fails; its return code is not checked.
-                                    gcnnWReport.Commit()
-                                    WW_TranStart = False
-                                    ' Set to 1 once any slip of any document has been committed.
-                                    PO_UploadFl = 1
-                                    m_WRUploadTorihikiskCd = ""
-                                    m_WRUploadTorihikiskNm1 = ""
-                                    m_WRUploadTorihikiskNm2 = ""
-
+                                    ' The issued-flag update comes before the commit; when
+                                    ' UpdateFl_DEN_FL_WRUpload fails, the archive record is
+                                    ' rolled back at NEXT_DATA.
                                     'DL11テーブル発行済区分更新
                                     WW_RtnSw = UpdateFl_DEN_FL_WRUpload(WR_DrSeg(WW_DataCount), PO_ErrMsg)
+                                    If WW_RtnSw <> 0 Then
+                                        WW_TrSw = 1
+                                    Else
+                                        gcnnWReport.Commit()
+                                        WW_TranStart = False
+                                        ' Set to 1 once any slip of any document has been committed.
+                                        PO_UploadFl = 1
+                                        m_WRUploadTorihikiskCd = ""
+                                        m_WRUploadTorihikiskNm1 = ""
+                                        m_WRUploadTorihikiskNm2 = ""
+                                    End If
                                 End If
 
                             End If
@@ -697,6 +700,11 @@ NEXT_DATA:
                     XlsxReport1.Report.End()
                 Catch ex As Exception
                 End Try
+            End If
+
+            If m_frmSyori IsNot Nothing Then
+                m_frmSyori.Close()
+                m_frmSyori = Nothing
             End If
 
             ' The connection is closed and disposed on every exit, including the early returns.
