@@ -117,6 +117,10 @@ Public Class DetailForm
             Me.txtJyuNoFr_Validated(Nothing, Nothing)
             Me.txtJyuNoTo_Validated(Nothing, Nothing)
 
+            If Me.ErrCheck(strErrMsg) < 0 Then
+                Exit Sub
+            End If
+
             If Me.SetJoken(strErrMsg) < 0 Then
                 Exit Sub
             End If
