@@ -1591,9 +1591,10 @@ Module MDL_FK30_WebReport
                 strUserDirectory.CreateIfNotExists()
                 'アップするファイルをバイナリで読み込む
                 Dim fileAzure As CloudFile = strUserDirectory.GetFileReference(PI_ChoboId & System.IO.Path.GetExtension(PI_FilePath.Trim).ToLower)
-                Dim uploadStream As FileStream = System.IO.File.OpenRead(PI_FilePath)
-                fileAzure.UploadFromStream(uploadStream)
-                uploadStream.Close()
+                Using uploadStream As FileStream = System.IO.File.OpenRead(PI_FilePath)
+                    fileAzure.UploadFromStream(uploadStream)
+                    uploadStream.Close()
+                End Using
             End If
 
             '全て処理終了
