@@ -187,6 +187,7 @@ Partial Public Class FRM_DL18_001
             dlg.SourceTable = m_dtPrintOn
             dlg.m_FK31_SimeYmd = m_Joken.SimeYmd
             dlg.ShowDialog(Me)
+            dlg.Dispose()
             '2021/07/28 GridEXエクセル出力対応 -----------------------E N D
 
 
