@@ -143,6 +143,7 @@ Partial Public Class FRM_DL18_001
                         If CInt(m_drSeqsk("Sumi")) <> 1 Then
                             If chkGokeiSeiqsyo.Checked AndAlso CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim() <> "" AndAlso strBeforeGrpKbn <> CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim() Then
                                 Dim drGrp() As DataRow = MDL_DL18_001.m_dtPrintOn.Select("Sumi = 0 AND NYUKIN_GRP_KBN ='" & Com06.Com06_ForSql(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim(), False) & "'", "SEQSK_CD ASC")
+                                decGokeiKin = CDec(m_drSeqsk("URI_KIN"))
                                 If drGrp.Length > 1 Then
                                     If chkGokeiSeiqsyo.Checked Then
                                         intRet = Print_GokeiSeq(CStr(m_drSeqsk("NYUKIN_GRP_KBN")).Trim(), drGrp)
@@ -173,8 +174,11 @@ Partial Public Class FRM_DL18_001
                             Application.DoEvents()
                             If MDL_DL18_Main.m_frmSyori.CancelClicked Then
                                 PO_ErrMsg = "処理を中止しました。"
-                                intErrFl = 1
-                                GoTo NEXT_SEQSK
+                                If blnTrans Then
+                                    MDL_FK30_WebReport.gcnnWReport.RollBack()
+                                    blnTrans = False
+                                End If
+                                Exit Try
                             End If
                         End If
 SET_GRP_KBN:
@@ -257,6 +261,7 @@ NEXT_SEQSK:
                         m_WRUploadTorihikiskNm1 = ""
                         m_WRUploadTorihikiskNm2 = ""
                     End If
+                    intErrFl = 0
                 Next
             End With
 
@@ -486,6 +491,10 @@ SET_GRP_KBN:
             ' Page.End errors are ignored because the page may already be ended.
             Try
                 XlsxReport1.Page.End()
+            Catch ex As Exception
+            End Try
+            Try
+                XlsxReport1.Report.End()
             Catch ex As Exception
             End Try
         End Try
