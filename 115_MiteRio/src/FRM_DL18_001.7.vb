@@ -618,7 +618,7 @@ ExitProc:
                     .Cell("**税抜御買上額", 0, WV_SeqCY).Value = CDec(PI_dr(WV_PCNT).Item("URI_KIN")) - CDec(PI_dr(WV_PCNT).Item("IKKATUZEI"))
                     .Cell("**今回御買上額", 0, WV_SeqCY).Attr.Format = "#,##0"
                     .Cell("**今回御買上額", 0, WV_SeqCY).Value = PI_dr(WV_PCNT).Item("URI_KIN")
-                    If CInt(m_drSeqsk.Item("TAX_PROC_FL")) = 2 Then
+                    If CInt(PI_dr(WV_PCNT).Item("TAX_PROC_FL")) = 2 Then
                         ' With TAX_PROC_FL 2 the tax is written as text in parentheses, so the
                         ' #,##0 format is not set. Any other value writes the number.
                         .Cell("**消費税", 0, WV_SeqCY).Value = "(" & ToCurrency(PI_dr(WV_PCNT).Item("IKKATUZEI")) & ")"
