@@ -83,11 +83,14 @@ Public Class FRM_DL21_002
         Dim strErrMsg As String = ""
         Try
             '項目の再設定
-            txtJyuNoFr_Validated(Nothing, Nothing)
             txtJyuNoTo_Validated(Nothing, Nothing)
+            txtJyuNoFr_Validated(Nothing, Nothing)
             ' With a Nothing sender the handler takes its Else branch, so this call aligns the
             ' delivery-date pair, not the order-date pair.
             txtDenYmdFr_Validated(Nothing, Nothing)
+
+            '範囲チェック
+            If ErrCheck(strErrMsg) < 0 Then Exit Sub
 
             '項目の再設定
             If SetJoken(strErrMsg) < 0 Then Exit Sub
