@@ -434,7 +434,7 @@ Public Class FRM_DL46_001
             End If
 
             '処理中フォーム
-            If Not m_frmSyori Is Nothing Then
+            If m_frmSyori Is Nothing Then
                 m_frmSyori = New FRM_COM09_001(Me, True, {"データ取得中", "データ表示中"})
                 m_frmSyori.SetBarValue(1, 0, 0)
             End If
@@ -1171,11 +1171,11 @@ Public Class FRM_DL46_001
                     Dim drMeisai As DataRow = drMeisais(col)
 
                     If col <> 0 Then
-                        ' Page-break rule: the limit is lines per item times items per page. In
-                        ' two-line mode that is 13 × 2 = 26. Items land at rows 0, 2, …, 26, and
-                        ' the item after the one at row 26 opens the next page at row 0. In
-                        ' three-line mode the limit is 9 × 3 = 27, with rows 0, 3, …, 27.
-                        If intRowLine >= (intDet1LineMax * intDet1LineUse) Then
+                        ' Page-break rule: the last item row is lines per item times (items per
+                        ' page - 1). In two-line mode that is 12 × 2 = 24. Items land at rows 0,
+                        ' 2, …, 24, and the item after the one at row 24 opens the next page at
+                        ' row 0. In three-line mode it is 8 × 3 = 24, with rows 0, 3, …, 24.
+                        If intRowLine >= ((intDet1LineMax - 1) * intDet1LineUse) Then
                             '改ページ
                             '********************************************************************************************************
                             intAllLine += 1
