@@ -444,7 +444,7 @@ Module MDL_DL46_001
 
 			SQL.AppendLine(" IsNull(TU.TANKA_KETA, 0) AS TANKA_KETA, ")
 			SQL.AppendLine(" IsNull(TU.KIN_KETA, 0) AS KIN_KETA, ")
-			SQL.AppendLine(" IsNull(TU.KIN_KETA, 0) AS TUKA_KIGO ")
+			SQL.AppendLine(" IsNull(TU.TUKA_KIGO, '') AS TUKA_KIGO ")
 			
 			SQL.AppendLine("FROM ")
 			SQL.AppendLine(" D21_HTU_HD AS H ")
