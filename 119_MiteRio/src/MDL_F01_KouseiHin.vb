@@ -148,7 +148,7 @@ Module MDL_F01_KouseiHin
 
             ' The loop writes a group only when the next key starts, so the last group is written
             ' here. The error line reported is the last line of the file.
-            If Kousin(myStruct, PO_ErrMsg) <> 0 Then
+            If arrDatas.Count <> 0 AndAlso Kousin(myStruct, PO_ErrMsg) <> 0 Then
                 PO_ErrMsg = CStr(arrLines.Length - 1 + 1) & "行目" & vbCrLf & PO_ErrMsg
                 GoTo Catch_Ward
             End If
