@@ -557,7 +557,7 @@ PROC_EXIT:
                             End If
                         End If
 
-                        PO_Struct.BUGYO_HJO = Dat
+                        PO_Struct.DAIJIN_HJO = Dat
 
 
                     Case MyId.SIYO_KBN
