@@ -373,7 +373,7 @@ Module MDL_F01_Nounyu
                     If strTrim.Substring(0, 1) = """" Then
                         strTrim = strTrim.Substring(1)
                     End If
-                    If strTrim.Substring(strTrim.Length - 1, 1) = """" Then
+                    If strTrim <> "" AndAlso strTrim.Substring(strTrim.Length - 1, 1) = """" Then
                         strTrim = strTrim.Substring(0, strTrim.Length - 1)
                     End If
                 End If
