@@ -1731,7 +1731,7 @@ Module MDL_F01_Sirsk
                         If gunyKAIKEI_SOFT = genmKaikeiSoft.Yayoi Then
                             LvItem.Text = "弥生補助"
                             LvItem.ToolTipText = vbCrLf & CStr(24) & " ﾊﾞｲﾄまで"
-                            LvItem.ToolTipText = vbCrLf & "弥生補助はシフトJISで入力可能な文字しか設定できません。" &
+                            LvItem.ToolTipText &= vbCrLf & "弥生補助はシフトJISで入力可能な文字しか設定できません。" &
                                                  "シフトJIS以外の文字が指定された場合は文字化けする可能性があります"
                         Else
                             Continue For
