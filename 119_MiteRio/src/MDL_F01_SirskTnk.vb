@@ -266,7 +266,7 @@ Module MDL_F01_SirskTnk
                         If strW_value.Substring(0, 1) = """" Then
                             strW_value = strW_value.Substring(1)
                         End If
-                        If strW_value.Substring(strW_value.Length - 1, 1) = """" Then
+                        If strW_value <> "" AndAlso strW_value.Substring(strW_value.Length - 1, 1) = """" Then
                             strW_value = strW_value.Substring(0, strW_value.Length - 1)
                         End If
                     End If
@@ -476,7 +476,7 @@ Module MDL_F01_SirskTnk
                         objW_item.Text = "仕入単価(税込)"
                         objW_item.ToolTipText += vbCrLf & "数値を指定"
                         objW_item.ToolTipText += vbCrLf & "0～" & CStr(999999999)
-                    Case MyId.SIRSK_CD, MyId.HIN_CD, MyId.GTANKA_FL
+                    Case MyId.SIRSK_CD, MyId.HIN_CD, MyId.GTANKA_FL, MyId.OUTHIN_CD
                         Continue For
                 End Select
 
