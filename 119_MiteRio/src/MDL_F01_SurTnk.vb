@@ -407,8 +407,15 @@ Module MDL_F01_SurTnk
                         m_existMyRec = False
                         ' CI_NORMAL means a row with this key exists, so the row becomes an
                         ' update. -150 means there is none, so it becomes an insert. Any other
-                        ' value aborts the import. The key used includes NOUNYU_CD and TANKA_FL as
-                        ' they stand when column 3 is reached.
+                        ' value aborts the import. The key used includes the row's NOUNYU_CD
+                        ' column value, when present, and TANKA_FL as it stands here.
+                        Dim idxNounyu As Integer = m_arrID.IndexOf(MyId.NOUNYU_CD)
+                        If idxNounyu >= 0 Then
+                            Dim nouDat As String = dataAry(idxNounyu).Trim
+                            If nouDat.StartsWith("""") Then nouDat = nouDat.Substring(1)
+                            If nouDat.EndsWith("""") Then nouDat = nouDat.Substring(0, nouDat.Length - 1)
+                            PO_Struct.NOUNYU_CD = nouDat
+                        End If
                         ret = m_clsSurTnk.FncLockMyRec(PO_Struct, PO_ErrMsg, -1)
                         If ret = CI_NORMAL Then
                             m_existMyRec = True
@@ -494,7 +501,7 @@ Module MDL_F01_SurTnk
                                     gKetaTANKA_SYOSU_DISP, m_lstToksk(intK).KNG_HSU_FL)
             End If
 
-            If m_existMyRec Then
+            If Not m_existMyRec Then
                 PO_Struct.MNT_YMD = gcnnMain.GetSvrTime(False)
                 PO_Struct.TRK_YMD = gcnnMain.GetSvrTime(False)
                 PO_Struct.INPMAN = gstrInpMan
