@@ -37,8 +37,8 @@ Public Class OpeningStockForm
         StKaznKinNuki
 
         ''' <summary>
-        ''' Cnter must stay last, because SetSpdDefine sets ColumnCount to Cnter + 1 (8), and End
-        ''' and the hidden-column setup also use it.
+        ''' Cnter must stay last, because SetSpdDefine sets ColumnCount to Cnter + 1 (8), and the
+        ''' hidden-column setup also uses it.
         ''' </summary>
         Cnter            'カウンタ
 
@@ -59,6 +59,7 @@ Public Class OpeningStockForm
     Private m_curCol As Integer
 
     Private m_curEditor As Control
+    Private m_EditorScrollHidden As Boolean = False
     Private m_SpdMouseDownFlg As Boolean = False
 
     Private m_mode As MyMode
@@ -572,7 +573,7 @@ Public Class OpeningStockForm
     Private Sub spdMaster_TopChange(sender As Object, e As TopChangeEventArgs) Handles spdMaster.TopChange
         ' Only an editor in a scrolling row, at or below the frozen rows, needs moving when the
         ' list scrolls vertically.
-        If m_curEditor IsNot Nothing AndAlso m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
+        If (m_curEditor IsNot Nothing OrElse m_EditorScrollHidden) AndAlso m_curRow >= spdMaster.ActiveSheet.FrozenRowCount Then
             'スクロールバーバーで移動した場合エディタが表示されたままになるので再表示する
             ResizeEditor()
         End If
@@ -591,6 +592,7 @@ Public Class OpeningStockForm
     Private Sub ShowEditor(ByVal PI_Row As Integer, ByVal PI_Col As Integer)
         Dim errMsg As String = ""
         Try
+            m_EditorScrollHidden = False
             ' An out-of-range cell returns at once, and so does every cell when the grid has zero
             ' rows. Finally still runs and moves focus to the editor or to spdMaster.
             If (PI_Row < 0 Or spdMaster.ActiveSheet.RowCount <= PI_Row) _
@@ -681,6 +683,7 @@ Public Class OpeningStockForm
         ' HideEditor then also writes the editor's value back into the cell.
         If rect.Left <= 0 Or rect.Top <= 0 Then
             '画面外の場合
+            If m_curEditor IsNot Nothing Then m_EditorScrollHidden = True
             Me.HideEditor()
         Else
             If m_curEditor Is Nothing Then
@@ -1095,7 +1098,7 @@ Public Class OpeningStockForm
                             e.Handled = True
                             HideEditor()
                             nextRow = m_curRow
-                            nextCol = enmCol.Cnter
+                            nextCol = enmCol.StKaznKinNuki
 
                             ShowEditor(nextRow, nextCol)
 
@@ -1220,9 +1223,11 @@ Public Class OpeningStockForm
             MDL_F02_Main.m_Joken.Initialize()
             ' The filter values are put into MDL_F02_Main.m_Joken, which is reset just before,
             ' ahead of the ReadZaikoData call.
+            Me.Invoke(New MethodInvoker(Sub()
             MDL_F02_Main.m_Joken.SoukoCd = txtSoukoCd.Text
             MDL_F02_Main.m_Joken.HinCd = txtHinCd.Text
             MDL_F02_Main.m_Joken.OnlyDataAri = chkOnlyDataAri.Checked
+                                        End Sub))
 
             ' A new DataSet is made for each load, and RunWorkerCompleted reads only Tables(0).
             m_ds = New DataSet
@@ -1599,6 +1604,7 @@ Public Class OpeningStockForm
             dt.Columns.Add("JUR", GetType(Decimal))
             dt.Columns.Add("ZEIOFF", GetType(Decimal))
 
+            Me.Invoke(New MethodInvoker(Sub()
             With spdMaster.ActiveSheet
                 For rowCnt = 0 To .RowCount - 1
                     '変更になったものだけ処理
@@ -1620,6 +1626,7 @@ Public Class OpeningStockForm
                     End If
                 Next rowCnt
             End With
+                                        End Sub))
 
             If StockDataAccess.Write_R31_SOUKO_HIN(dt, errMsg) < 0 Then Exit Try
 
