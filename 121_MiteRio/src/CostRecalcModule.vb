@@ -823,8 +823,8 @@ Module CostRecalcModule
                             ' The warehouse for the average is the header's SYUSOUKO_CD when it is
                             ' set, otherwise the line's SOUKO_CD. The selection query already puts
                             ' D42.SOUKO_CD into SYUSOUKO_CD for header code '714'.
-                            ' GetRuikeiDistinct lists the cumulative pairs from that same
-                            ' SYUSOUKO_CD column.
+                            ' GetRuikeiDistinct lists the cumulative pairs with the same
+                            ' fallback to the line's SOUKO_CD.
                             If Trim(LS_NskHd_WK.SYUSOUKO_CD) <> "" Then
                                 WW_TargetSoukoCd = Trim(LS_NskHd_WK.SYUSOUKO_CD)
                             Else
@@ -950,10 +950,10 @@ Module CostRecalcModule
                             ' puts 370.368 in the work, against a rounded KIN. It falls back to
                             ' the rounded amount only when the price or the quantity is 0.
                             If LS_NskBd_WK.G_TANKA_FL = "K" Then
-                                If LS_NskBd_WK.TANKA = 0 Or LS_NskBd_WK.JUR = 0 Then
+                                If LS_NskBd_WK.TANKA_JUR = 0 Or LS_NskBd_WK.JUR = 0 Then
                                     WW_InfoZeioff.ZEIOFF = LS_NskBd_WK.ZEIOFF
                                 Else
-                                    WW_InfoZeioff.ZEIOFF = LS_NskBd_WK.JUR * LS_NskBd_WK.TANKA
+                                    WW_InfoZeioff.ZEIOFF = LS_NskBd_WK.JUR * LS_NskBd_WK.TANKA_JUR
                                 End If
                             Else
                                 If LS_NskBd_WK.TANKA = 0 Or LS_NskBd_WK.SUR = 0 Then
@@ -1970,14 +1970,14 @@ Module CostRecalcModule
             ' This builds the distinct warehouse/product pairs touched by the day's movement,
             ' sales and production lines, whatever their costing method. UNION ALL keeps
             ' duplicates across the three sources and the outer DISTINCT removes them. Movement
-            ' lines contribute their SYUSOUKO_CD.
+            ' lines contribute their SYUSOUKO_CD, or their own SOUKO_CD when that is blank.
             WW_Sb.AppendLine("SELECT ")
             WW_Sb.AppendLine(" DISTINCT Z.SOUKO_CD, Z.HIN_CD ")
             WW_Sb.AppendLine(" FROM ")
             WW_Sb.AppendLine(" ( ")
             WW_Sb.AppendLine("  ( ")
             WW_Sb.AppendLine("   SELECT ")
-            WW_Sb.AppendLine("    DISTINCT Nsk.SYUSOUKO_CD AS SOUKO_CD, Nsk.HIN_CD ")
+            WW_Sb.AppendLine("    DISTINCT CASE WHEN RTRIM(Nsk.SYUSOUKO_CD) <> '' THEN Nsk.SYUSOUKO_CD ELSE Nsk.SOUKO_CD END AS SOUKO_CD, Nsk.HIN_CD ")
             WW_Sb.AppendLine("   FROM ")
             WW_Sb.AppendLine("    ( ")
             WW_Sb.AppendLine("")
@@ -1999,7 +1999,7 @@ Module CostRecalcModule
             WW_Sb.AppendLine("  UNION ALL ")
             WW_Sb.AppendLine("  ( ")
             WW_Sb.AppendLine("   SELECT ")
-            WW_Sb.AppendLine("    DISTINCT Prd.SOUKO_CD, Prd.HIN_CD ")
+            WW_Sb.AppendLine("    DISTINCT Prd.Bd_SOUKO_CD AS SOUKO_CD, Prd.HIN_CD ")
             WW_Sb.AppendLine("   FROM ")
             WW_Sb.AppendLine("    ( ")
             WW_Sb.AppendLine("")
