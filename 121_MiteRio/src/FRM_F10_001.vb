@@ -206,6 +206,9 @@ Partial Public Class FRM_F10_001
 
             '対象機関の取得
             If GetKikan(txtYM.Text, sErrMsg) <> 0 Then
+                lblKikan.Text = ""
+                g_strKikanFrom = ""
+                g_strKikanTo = ""
                 Exit Try
             End If
 
@@ -238,6 +241,9 @@ Partial Public Class FRM_F10_001
         Finally
             '修正フラグをクリア
             txtYM.Modified = False
+            If sErrMsg <> "" Then
+                MessageBox.Show(sErrMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End If
         End Try
 
     End Sub
@@ -269,13 +275,13 @@ Partial Public Class FRM_F10_001
                 If IsNumeric(sTmpBuf) Then
                     ' Stored values are the FormWindowState numbers written by FormClosing: 0
                     ' Normal, 1 Minimized, 2 Maximized. Position and size are restored only for
-                    ' values other than 0 and 2.
+                    ' values other than 1 and 2.
                     Select Case CType(sTmpBuf, Integer)
-                        Case Windows.Forms.FormWindowState.Normal
+                        Case Windows.Forms.FormWindowState.Minimized
                             'Do Nothing
                         Case Windows.Forms.FormWindowState.Maximized
                             Me.WindowState = Windows.Forms.FormWindowState.Maximized
-                        Case Else '縮小化された状態(Minimized)は記録しない
+                        Case Else '通常の状態(Normal)
                             '位置とサイズを復元
                             If Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", sTmpBuf) = 0 Then
                                 If IsNumeric(sTmpBuf) Then
@@ -580,6 +586,11 @@ Partial Public Class FRM_F10_001
                 Exit Try
             End If
 
+            If g_strKikanFrom = "" OrElse g_strKikanTo = "" Then
+                PO_ErrMsg = "対象期間を取得できません。指定年月を確認してください"
+                Exit Try
+            End If
+
             Dim strTmp As String
             If chkRecalcGenka.Checked = True Then
                 '原価計算を行う場合
@@ -627,7 +638,7 @@ Partial Public Class FRM_F10_001
             End If
             If chkInpYmdUpdate.Checked = True Then
                 '求められた至の日付が運用設定の入力可能年月日至より増えるとエラー
-                If gunyINP_MAX_YMD < g_strKikanTo Then
+                If gunyINP_MAX_YMD <= g_strKikanTo Then
                     PO_ErrMsg = "実行後の入力可能年月日自の日付が、至の日付を越えてしまいます。" & vbCr &
                                 "先に、「運用設定」→「入力可能年月日至」の日付を変更してください"
                     Exit Try
@@ -687,8 +698,9 @@ Partial Public Class FRM_F10_001
 
                 '結果メッセージをUnbilledSlipListFormで表示
                 If iRet12 = 0 Then
-                    Dim frm2 As New UnbilledSlipListForm(listErrInfo)
-                    frm2.ShowDialog(Me)
+                    Using frm2 As New UnbilledSlipListForm(listErrInfo)
+                        frm2.ShowDialog(Me)
+                    End Using
                 End If
 
                 If iRet12 = 15 Then
