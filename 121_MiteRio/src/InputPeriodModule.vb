@@ -91,9 +91,9 @@ PROC_EXIT:
                 GoTo PROC_EXIT
             End If
 
-            ' Reads rows 0 and 1 only; each value is matched by UNYO_KEY, so the row order does
+            ' Reads every returned row; each value is matched by UNYO_KEY, so the row order does
             ' not matter.
-            For i As Integer = 0 To 1 Step 1
+            For i As Integer = 0 To ds.Tables(0).Rows.Count - 1 Step 1
                 If ds.Tables(0).Rows(i).Item("UNYO_KEY").ToString = "INP_MIN_YMD" Then
                     PO_InpMinYmd = ds.Tables(0).Rows(i).Item("UNYO_VAL").ToString
                 End If
@@ -127,7 +127,7 @@ PROC_EXIT:
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetMikeijouCheck(ByRef PO_MikeijouList As List(Of String), _
-                                        ByVal PO_ErrMsg As String) As Integer
+                                        ByRef PO_ErrMsg As String) As Integer
 
         Dim strBuf As New StringBuilder
         Dim iRtn As Integer = -255
