@@ -607,6 +607,7 @@ PROC_EXIT:
             w_spdSheet.Columns(w_spdSheet.ActiveColumnIndex).Width = w_spdSheet.Columns(w_spdSheet.ActiveColumnIndex).GetPreferredWidth
             Call ClearIniWidth()
         End If
+        wFrm.Dispose()
     End Sub
 
     Private Sub btnMoveLeft_Click(sender As Object, e As EventArgs) Handles btnMoveLeft.Click
