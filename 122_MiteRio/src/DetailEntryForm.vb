@@ -423,7 +423,7 @@ Partial Public Class DetailEntryForm
             lblGaiKin_Title.Visible = False
             txtGaiKinFr.Visible = False
             txtGaiKinTo.Visible = False
-            lblGaiTanka_Kara.Visible = False
+            lblGaiKin_Kin.Visible = False
             lblGaikokuFl_Title.Visible = False
             chkGaikoku_Uti.Visible = False
             chkGaikoku_Soto.Visible = False
