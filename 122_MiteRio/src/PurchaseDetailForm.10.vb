@@ -10,6 +10,8 @@ Partial Public Class PurchaseDetailForm
         ' and the Finally still closes the progress form.
         Export_ExcelDirect = -255
 
+        Dim xlWork As OfficeOpenXml.ExcelPackage = Nothing
+
         Try
             Dim xlCounter As Integer
             Dim strWrite As String
@@ -31,7 +33,7 @@ Partial Public Class PurchaseDetailForm
 
             m_frmSyori.SetBarValue(PI_ds.Tables(0).Rows.Count, 0, 0)
 
-            Dim xlWork As New OfficeOpenXml.ExcelPackage(fiNewFile)
+            xlWork = New OfficeOpenXml.ExcelPackage(fiNewFile)
             Dim xlSheet As OfficeOpenXml.ExcelWorksheet = xlWork.Workbook.Worksheets.Add("Sheet1")
 
             xlCounter = 1
@@ -142,6 +144,8 @@ Partial Public Class PurchaseDetailForm
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
+
+                If xlWork IsNot Nothing Then xlWork.Dispose()
 
             Catch ex As Exception
             End Try
