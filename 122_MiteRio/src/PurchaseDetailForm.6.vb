@@ -169,6 +169,7 @@ Partial Public Class PurchaseDetailForm
                     _groupTotals(KeyNo).Sur += CDec(PI_row.Item("SUR"))
                     _groupTotals(KeyNo).Jur += CDec(PI_row.Item("JUR"))
                     _groupTotals(KeyNo).Kin += CDec(PI_row.Item("KIN"))
+                    _groupTotals(KeyNo).GaiKin += CDec(PI_row.Item("GAI_KIN"))
 
                     ' The remaining quantity is summed only when that total is wanted.
                     If m_Joken.NeedZanSyukei Then
