@@ -182,8 +182,8 @@ Partial Module CellDefinitions
             If Trim(.JyuNoTo) <> "" Then sb.AppendLine("B.JYU_NO <= '" & Com06_ForSql(Trim(.JyuNoTo).PadLeft(9), False) & "' AND ")
 
             '品番
-            If .HinCdFr <> "" Then sb.AppendLine("B.HIN_CD >= '" & .HinCdFr & "' AND ")
-            If .HinCdTo <> "" Then sb.AppendLine("B.HIN_CD <= '" & .HinCdTo & "' AND ")
+            If .HinCdFr <> "" Then sb.AppendLine("B.HIN_CD >= '" & Com06_ForSql(.HinCdFr, False) & "' AND ")
+            If .HinCdTo <> "" Then sb.AppendLine("B.HIN_CD <= '" & Com06_ForSql(.HinCdTo, False) & "' AND ")
 
             '品名
             If .Hinmei_Like <> "" Then sb.AppendLine("(LOWER(B.HIN_NM1) LIKE LOWER( N'%" & Com06_ForSql(.Hinmei_Like, False) & "%')) AND ")
@@ -228,8 +228,8 @@ Partial Module CellDefinitions
             If .GaiKinTo <> "" Then sb.AppendLine("B.GAI_KIN <= " & .GaiKinTo & " AND ")
 
             'ロットNo
-            If .LotNoFr <> "" Then sb.AppendLine("B.LOT_NO >= '" & .LotNoFr & "' AND ")
-            If .LotNoTo <> "" Then sb.AppendLine("B.LOT_NO <= '" & .LotNoTo & "' AND ")
+            If .LotNoFr <> "" Then sb.AppendLine("B.LOT_NO >= '" & Com06_ForSql(.LotNoFr, False) & "' AND ")
+            If .LotNoTo <> "" Then sb.AppendLine("B.LOT_NO <= '" & Com06_ForSql(.LotNoTo, False) & "' AND ")
 
             'ロット連番
             If .LotRenbanFr <> "" Then sb.AppendLine("B.LOT_RENBAN >= " & .LotRenbanFr & " AND ")
