@@ -349,7 +349,7 @@ exit_function:
         Try
             'SQL生成
             sb.AppendLine("SELECT * FROM C15_UNYO WHERE ")
-            sb.AppendLine(" UNYO_KEY LIKE '" & Replace(PI_Prefix, "'", "''") & "%' AND ")
+            sb.AppendLine(" UNYO_KEY LIKE '" & Replace(Replace(PI_Prefix, "'", "''"), "_", "[_]") & "%' AND ")
             sb.AppendLine(" PG_ID = @PG_ID AND ")
             sb.AppendLine(" KAISYA_CD = '" & gstrKaiCd & "' ")
 
