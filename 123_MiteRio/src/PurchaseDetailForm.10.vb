@@ -202,6 +202,7 @@ Partial Public Class PurchaseDetailForm
         ' Stays -255 unless the end is reached, so cancel and errors both return non-zero; on
         ' cancel Save is never called and any old file is already deleted.
         Export_ExcelDirect = -255
+        Dim xlsexcel As OfficeOpenXml.ExcelPackage = Nothing
         Try
             PO_ErrMsg = ""
 
@@ -216,7 +217,7 @@ Partial Public Class PurchaseDetailForm
             ' The row count is the progress maximum; CountUp adds one per exported row.
             m_frmSyori.SetBarValue(PI_ds.Tables(0).Rows.Count, 0, 0)
 
-            Dim xlsexcel As OfficeOpenXml.ExcelPackage = New OfficeOpenXml.ExcelPackage(fiDatafile)
+            xlsexcel = New OfficeOpenXml.ExcelPackage(fiDatafile)
             Dim xlssheet As OfficeOpenXml.ExcelWorksheet = xlsexcel.Workbook.Worksheets.Add("Sheet1")
 
             Dim xRow As Integer
@@ -311,6 +312,10 @@ Partial Public Class PurchaseDetailForm
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod().Name
             Exit Function
         Finally
+            If Not xlsexcel Is Nothing Then
+                xlsexcel.Dispose()
+                xlsexcel = Nothing
+            End If
             ' Runs on success, cancel and error alike, so the progress form is always closed.
             Try
                 If Not m_frmSyori Is Nothing Then
