@@ -336,6 +336,7 @@ Partial Public Class PurchaseDetailForm
             Try
                 If Not frm Is Nothing Then
                     frm.Close()
+                    frm.Dispose()
                     frm = Nothing
                 End If
             Catch ex As Exception
