@@ -427,7 +427,6 @@ Partial Public Class PurchaseDetailForm
         '入力値を保存
         typus1.JpnColNm = "配賦済フラグ"
         typus1.SqlColNm = "(CASE H.HAIFU_SUMI_FL WHEN 1 THEN '配賦済' ELSE '未配賦' END) AS HAIFU_SUMI_FL_NM "
-        typus1.SqlColNm = "H.HAIFU_SUMI_FL "
         typus1.SaveColNm = "HAIFU_SUMI_FL_NM"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(typus1)
