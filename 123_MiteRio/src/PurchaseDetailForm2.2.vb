@@ -92,7 +92,7 @@ Partial Public Class PurchaseDetailForm2
             Me.lblGaiKin_Title.Visible = False
             Me.txtGaiKinFr.Visible = False
             Me.txtGaiKinTo.Visible = False
-            Me.lblGaiTanka_Kara.Visible = False
+            Me.ForeignAmountUnitLabel.Visible = False
             Me.lblGaikokuFl_Title.Visible = False
             Me.ForeignDomesticCheck.Visible = False
             Me.chkGaikoku_Soto.Visible = False
