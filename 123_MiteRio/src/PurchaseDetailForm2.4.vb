@@ -654,7 +654,7 @@ Partial Public Class PurchaseDetailForm2
 
     Private Sub btnSelectOutput_Click(sender As System.Object, e As System.EventArgs) Handles btnSelectOutput.Click
 
-        Dim frm As New FRM_LS03_003
+        Using frm As New FRM_LS03_003
         Dim dr As DialogResult = frm.ShowDialog()
 
         If dr <> Windows.Forms.DialogResult.OK Then
@@ -679,6 +679,7 @@ Partial Public Class PurchaseDetailForm2
             ClearIniWidth()
 
         End With
+        End Using
 
     End Sub
 
