@@ -504,6 +504,10 @@ Partial Public Class LedgerSearchForm
 
         Dim ErrMsg As String = ""
         Try
+            If ErrCheck(ErrMsg) < 0 Then
+                Exit Try
+            End If
+
             'ボタン使用不可
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
