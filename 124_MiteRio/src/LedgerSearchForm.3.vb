@@ -31,7 +31,7 @@ Partial Public Class LedgerSearchForm
             ' transaction that failed to start.
             blnTransStart = True
 
-            If PaymentDetailModule.SaveUserJoken(m_Joken.JokenNm, PI_Joken, strErrMsg) < 0 Then
+            If PaymentDetailModule.SaveUserJoken(PI_JokenNm, PI_Joken, strErrMsg) < 0 Then
                 Exit Try
             End If
 
