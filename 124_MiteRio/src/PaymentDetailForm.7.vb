@@ -261,7 +261,7 @@ Partial Public Class PaymentDetailForm
         ' B.KOZA_CD and the account name are joined with a space, and a missing name becomes
         ' ''. For example, code A1 with no matching account gives "A1 " with a trailing space.
         ' Under SQL Server's default settings, a NULL KOZA_CD makes the whole value NULL.
-        type1.SqlColNm = "(B.KOZA_CD + ' ' + IsNull(KZ.KOZA_NM, '')) AS KOZA_CD_RM "
+        type1.SqlColNm = "(B.KOZA_CD + ' ' + IsNull(KZ.KOZA_NM, '')) AS SOUKO_CD_RM "
         type1.SaveColNm = "SOUKO_CD_RM"
         type1.XlsDataType = enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(type1)
