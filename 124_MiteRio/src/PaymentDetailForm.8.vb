@@ -40,7 +40,7 @@ Partial Public Class PaymentDetailForm
         SpdExpCol = New FK12.gtypExpCol
         SpdExpCol.JpnColNm = "仕入先コード・仕入先略名"
         SpdExpCol.SqlColNm = "(H.SIRSK_CD + ' ' + SK.SIRSK_RM) AS SIRSK_CD_RM "
-        SpdExpCol.SaveColNm = "TOKSK_CD_RM"
+        SpdExpCol.SaveColNm = "SIRSK_CD_RM"
         SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColPivt.Add(SpdExpCol)
 
@@ -407,7 +407,7 @@ Partial Public Class PaymentDetailForm
             '' プログレスバー初期化 2016.02.16
             m_frmSyori.SetBarValue(PI_ds.Tables(0).Rows.Count, 0, 0)
 
-            Dim ep As OfficeOpenXml.ExcelPackage = New OfficeOpenXml.ExcelPackage(Fi)
+            Using ep As OfficeOpenXml.ExcelPackage = New OfficeOpenXml.ExcelPackage(Fi)
 
             Dim s As OfficeOpenXml.ExcelWorksheet = ep.Workbook.Worksheets.Add(SHEETNM)
 
@@ -502,6 +502,7 @@ Partial Public Class PaymentDetailForm
 
             s.Cells.AutoFitColumns()
             ep.Save()
+            End Using
             ' Opens the saved file with the program Windows associates with it.
             COM08_OpenFile(PI_FileNm)
 
