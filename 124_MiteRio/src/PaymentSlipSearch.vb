@@ -96,6 +96,7 @@ Public Module FK03Sha
                 ' The flag is set before Close, so it is already set while the form closes.
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 ' Cleared so the next ShowSansyo builds a new form.
                 m_SansyoForm = Nothing
             End If
