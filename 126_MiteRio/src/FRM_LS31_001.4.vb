@@ -208,8 +208,8 @@ NextSkip:
                 spdMain.Sheets(i).FrozenTrailingRowCount = 2
             Next i
             spdMain.Sheets(0).Visible = False
-            ' Index 1 is the first supplier sheet, since the template at index 0 is hidden.
-            spdMain.ActiveSheetIndex = 1
+            ' Index 1 is the first supplier sheet, if any, since the template at index 0 is hidden.
+            If spdMain.Sheets.Count > 1 Then spdMain.ActiveSheetIndex = 1
             rtn = 0
 ' Every GoTo ERROR_EXIT lands here and skips the final steps, so rtn stays -255. Sheets already
 ' added remain in spdMain, and Finally shows strErrMsg.
