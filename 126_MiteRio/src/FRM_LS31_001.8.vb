@@ -264,7 +264,7 @@ Partial Public Class FRM_LS31_001
 
                                     ElseIf CInt(PI_row("MHAR_FUGO")) = -1 Then
                                         .Cells(iCurrentRow, 11).Value = _
-                                            m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeShaKin - _
+                                            m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin - _
                                             Shain - CDec(PI_row("SHA_KIN"))
 
                                     Else
@@ -284,7 +284,7 @@ Partial Public Class FRM_LS31_001
 
                                     ElseIf CInt(PI_row("MHAR_FUGO")) = -1 Then
                                         .Cells(iCurrentRow, 11).Value = _
-                                            m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeShaKin - _
+                                            m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin - _
                                             Shain - CDec(PI_row("SHA_KIN"))
 
                                     Else
@@ -302,7 +302,7 @@ Partial Public Class FRM_LS31_001
 
                                     ElseIf CInt(PI_row("MHAR_FUGO")) = -1 Then
                                         .Cells(iCurrentRow, 11).Value = _
-                                            m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeShaKin - _
+                                            m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin - _
                                             Shain - CDec(PI_row("SHA_KIN"))
 
                                     Else
