@@ -628,8 +628,10 @@ Partial Public Class FRM_LS31_001
             Next
 
             '一覧シートを非表示にする
-            spdMain.Sheets(0).Visible = False
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.Sheets(0).Visible = False
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             nRtn = 0
         Catch exp As Exception
