@@ -52,14 +52,14 @@ Partial Module OrderCellCatalog
             If .RateTo <> "" Then SQL.AppendLine("H.RATE <= " & .RateTo & " AND ")
 
             '御担当・得意先担当・建名・摘要・備考
-            If .Gotantou_Like <> "" Then SQL.AppendLine(" (LOWER(H.GOTANTOU) LIKE LOWER( N'%" & .Gotantou_Like & "%')) AND ")
-            If .TokskTno_Like <> "" Then SQL.AppendLine(" (LOWER(H.TOKSK_TNO) LIKE LOWER( N'%" & .TokskTno_Like & "%')) AND ")
+            If .Gotantou_Like <> "" Then SQL.AppendLine(" (LOWER(H.GOTANTOU) LIKE LOWER( N'%" & Com06_ForSql(.Gotantou_Like, False) & "%')) AND ")
+            If .TokskTno_Like <> "" Then SQL.AppendLine(" (LOWER(H.TOKSK_TNO) LIKE LOWER( N'%" & Com06_ForSql(.TokskTno_Like, False) & "%')) AND ")
             If .TikuCd <> "" Then SQL.AppendLine(" H.TIKU_CD = '" & .TikuCd & "' AND ")
-            If .Kenmei_Like <> "" Then SQL.AppendLine(" LOWER(H.KENMEI) LIKE LOWER( N'%" & .Kenmei_Like & "%') AND ")
-            If .Tekiyou_Like <> "" Then SQL.AppendLine(" (LOWER(H.TEKI_NM1) LIKE LOWER( N'%" & .Tekiyou_Like & "%') OR" & _
-                                                                " LOWER(H.TEKI_NM2) LIKE LOWER( N'%" & .Tekiyou_Like & "%')) AND ")
-            If .Memo_Like <> "" Then SQL.AppendLine(" (LOWER(H.MEMO) LIKE LOWER( N'%" & .Memo_Like & "%')) AND ")
-            If .Busyo_Like <> "" Then SQL.AppendLine(" (LOWER(H.BUSYO_NM) LIKE LOWER( N'%" & .Busyo_Like & "%')) AND ")
+            If .Kenmei_Like <> "" Then SQL.AppendLine(" LOWER(H.KENMEI) LIKE LOWER( N'%" & Com06_ForSql(.Kenmei_Like, False) & "%') AND ")
+            If .Tekiyou_Like <> "" Then SQL.AppendLine(" (LOWER(H.TEKI_NM1) LIKE LOWER( N'%" & Com06_ForSql(.Tekiyou_Like, False) & "%') OR" & _
+                                                                " LOWER(H.TEKI_NM2) LIKE LOWER( N'%" & Com06_ForSql(.Tekiyou_Like, False) & "%')) AND ")
+            If .Memo_Like <> "" Then SQL.AppendLine(" (LOWER(H.MEMO) LIKE LOWER( N'%" & Com06_ForSql(.Memo_Like, False) & "%')) AND ")
+            If .Busyo_Like <> "" Then SQL.AppendLine(" (LOWER(H.BUSYO_NM) LIKE LOWER( N'%" & Com06_ForSql(.Busyo_Like, False) & "%')) AND ")
 
             '取引区分
             If CInt(.Torihiki) <> 0 Then SQL.AppendLine("H.GENKAKE_FL = " & CStr(.Torihiki) & " And ")
@@ -78,8 +78,8 @@ Partial Module OrderCellCatalog
             '品物
             If .HinCdFr <> "" Then SQL.AppendLine(" B.HIN_CD >= '" & .HinCdFr & "' AND ")
             If .HinCdTo <> "" Then SQL.AppendLine(" B.HIN_CD <= '" & .HinCdTo & "' AND ")
-            If .Hinmei_Like <> "" Then SQL.AppendLine(" (LOWER(B.HIN_NM1) LIKE LOWER( N'%" & .Hinmei_Like & "%')) AND ")
-            If .HinNm2_Like <> "" Then SQL.AppendLine(" (LOWER(B.KIKAKU) LIKE LOWER( N'%" & .HinNm2_Like & "%')) AND ")
+            If .Hinmei_Like <> "" Then SQL.AppendLine(" (LOWER(B.HIN_NM1) LIKE LOWER( N'%" & Com06_ForSql(.Hinmei_Like, False) & "%')) AND ")
+            If .HinNm2_Like <> "" Then SQL.AppendLine(" (LOWER(B.KIKAKU) LIKE LOWER( N'%" & Com06_ForSql(.HinNm2_Like, False) & "%')) AND ")
 
             '入数・ケース数
             If .IriSurFr <> "" Then SQL.AppendLine("B.IRI_SUR >= " & .IriSurFr & " AND ")
