@@ -1429,6 +1429,11 @@ JUMP_END:
             'プログラムの既定のプリンタへ戻す
             FK01.FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
 
+            If frmPreview IsNot Nothing Then
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End If
+
             Try
                 '自前で起動したフォーカスを最前面に表示する
                 If Not m_frmSyori Is Nothing Then
