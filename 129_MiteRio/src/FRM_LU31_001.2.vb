@@ -92,9 +92,9 @@ Partial Public Class FRM_LU31_001
             Me.spdMain.Dock = DockStyle.Fill
 
 
-            ' Exit Sub still runs Finally, but a message and Abort appear only when strRtn was
-            ' set.
             If SetSpdDefine() <> 0 Then
+                ' SetSpdDefine has already shown its own message, so the form is only marked Abort.
+                Me.DialogResult = System.Windows.Forms.DialogResult.Abort
                 Exit Sub
             End If
 
