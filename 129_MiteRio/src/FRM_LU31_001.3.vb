@@ -470,7 +470,9 @@ Partial Public Class FRM_LU31_001
             '０シート目は元データ
             spdMain.Sheets(0).Visible = False
             ' Sheet 1 is the first customer sheet.
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.ActiveSheetIndex = 1
+            End If
 
             ShowData_T = 0
 
