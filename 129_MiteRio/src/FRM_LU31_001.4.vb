@@ -267,7 +267,9 @@ jump2:          '得意先計へ加算しない場合はここにジャンプ
             spdMain.Sheets(0).Visible = False   '2023/01/04 id:3 フィルタ用シートの削除
             ' Index 1 is the first customer sheet. It exists only when at least one customer was
             ' not skipped.
-            spdMain.ActiveSheetIndex = 1
+            If spdMain.Sheets.Count > 1 Then
+                spdMain.ActiveSheetIndex = 1
+            End If
             '2022/06/09 id:2 add_e
 
             ShowData_S = 0
