@@ -197,14 +197,17 @@ Partial Public Class FRM_LU31_001
             ' Preview and direct printing both print the document that PrintCommon produced from
             ' the template.
             FRM_Preview = New FRM_COM01_Preview("得意先元帳", gstrMyTmpDirNm & "\得意先元帳", strDefaultPrinterNm)
-            FRM_Preview.SetDocument(XlsxReport1.GetDocument("得意先元帳"))
-            If chkPreview.Checked = True Then
-                FRM_Preview.ShowDialog(Me)
-            Else
-                FRM_Preview.PrintDirect()
-            End If
-            FRM_Preview.Dispose()
-            FRM_Preview = Nothing
+            Try
+                FRM_Preview.SetDocument(XlsxReport1.GetDocument("得意先元帳"))
+                If chkPreview.Checked = True Then
+                    FRM_Preview.ShowDialog(Me)
+                Else
+                    FRM_Preview.PrintDirect()
+                End If
+            Finally
+                FRM_Preview.Dispose()
+                FRM_Preview = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As New StackTrace()
