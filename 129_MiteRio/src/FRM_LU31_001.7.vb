@@ -245,7 +245,7 @@ Partial Public Class FRM_LU31_001
                                 If CInt(PI_row("MUKE_FUGO")) = 1 Then
                                     .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin + cZZKesika_G + CDec(PI_row("NYK_KIN"))
                                 ElseIf CInt(PI_row("MUKE_FUGO")) = -1 Then
-                                    .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
+                                    .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
                                 Else
                                     '残高の符号が無い場合、金額はそのままの値
                                     .Cells(i_pos, 11).Value = m_denKei.MaeStartZan
