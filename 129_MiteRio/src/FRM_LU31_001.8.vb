@@ -401,7 +401,7 @@ THROUGH2:
                                     End If
                                     '得意先計に加算
                                     CalcAddTokKei()
-                                    m_denKei.Initialize(True, dtDen.Rows(nPtr), m_tokKei.UriCurrentZan, m_tokKei.MaeStartZan)
+                                    m_denKei.Initialize(True, dtDen.Rows(nPtr), m_tokKei.UriCurrentZan, m_tokKei.MaeCurrentZan)
                                 End If
                                 If m_Joken.DenKei <> DenpyoKei.Denpyo Then
                                     '明細を出力する 
