@@ -809,10 +809,11 @@ Module MDL_LU31_001
         strSql.AppendLine(" IsNull(KESI.MIN_KESI_YMD, '') AS MIN_KESI_YMD, ")
         strSql.AppendLine(" IsNull(KESI.MAX_KESI_YMD, '') AS MAX_KESI_YMD, ")
         strSql.AppendLine(" IsNull(KESI.KESI_KIN, 0 ) AS KESI_KIN, ")
-        ' Here TAX_PROC_FL 0 falls into the ELSE branch and uses IKKATUZEI; only 2 gives KIN
-        ' alone.
+        ' As in SubMakeSql_GetUri_T, TAX_PROC_FL 2 gives KIN alone, 0 gives KIN + ZEI, and anything
+        ' else gives KIN + IKKATUZEI.
         strSql.AppendLine(" CASE UH.TAX_PROC_FL " &
                           " WHEN 2 THEN UB.KIN " &
+                          " WHEN 0 THEN (UB.KIN + UB.ZEI) " &
                           " ELSE (UB.KIN + UB.IKKATUZEI) END AS KESI_TAISYO, ")
         strSql.AppendLine(" 0 AS NYK_KIN,")
         strSql.AppendLine(" UB.BIKOU, UB.CHECK_MK,")
