@@ -424,7 +424,7 @@ Module RankingDataLoader
                     sql.Replace("##売上データ追加結合テーブル", " ")
                     sql.Replace("##グループ化コード", " UH.BUKA_CD ")
                     If m_Joken.BusinessCode <> "" Then
-                        sql.Replace("##抜粋条件", " UH.JIGYO_CD = '" & SqlText(m_Joken.BusinessCode) & "' AND ")
+                        sql.Replace("##抜粋条件", " UH.JIGYOU_CD = '" & SqlText(m_Joken.BusinessCode) & "' AND ")
                     Else
                         sql.Replace("##抜粋条件", "")
                     End If
@@ -548,7 +548,7 @@ Module RankingDataLoader
                     sql.Replace("##売上データ追加結合テーブル", " ")
 
                     If m_Joken.BusinessCode <> "" Then
-                        sql.Replace("##抜粋条件", " UH.JIGYO_CD = '" & SqlText(m_Joken.BusinessCode) & "' AND ")
+                        sql.Replace("##抜粋条件", " UH.JIGYOU_CD = '" & SqlText(m_Joken.BusinessCode) & "' AND ")
                     Else
                         sql.Replace("##抜粋条件", "")
                     End If
