@@ -52,6 +52,9 @@ Partial Public Class SalesAnalysisForm
             row.Initialize()
             ' Tabs, charts and tables are rebuilt from scratch on each call, keeping their
             ' indexes aligned from 0.
+            For iTab As Integer = Me.tabSuii.TabPages.Count - 1 To 0 Step -1
+                Me.tabSuii.TabPages(iTab).Dispose()
+            Next
             Me.tabSuii.TabPages.Clear()
             m_Chart.Clear()
 
