@@ -145,7 +145,7 @@ Partial Public Class FRM_D21_001
                                 ' The Space search limits warehouses to the user's business code.
                                 ' The Enter lookup below passes "" instead.
                                 intRetCODE = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02.FK02Siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
-                                If intRetCODE = 0 Then
+                                If bCanUse AndAlso intRetCODE = 0 Then
                                     With m_MeisaiInput_Souko
                                         .Initialize()
                                         .SOUKO_CD = FK02.gusrFK02_Souko.SOUKO_CD.Trim()
