@@ -218,8 +218,7 @@ Partial Public Class FRM_D11_001
                                     End If
                                 Else
                                     If Not txtEditorStr_Cd.ReadOnly Then
-                                        ' e.Handled stays False on this Space path, so
-                                        ' FncItiranKeyDown still runs after the popup.
+                                        e.Handled = True
                                         nRtn = FK02.FK02_Search_Souko(txtEditorStr_Cd.Text, True, FK02siyokbn.SiyoOn, m_Tanto.JIGYOU_CD, -1)
                                         If nRtn = Com01Def.Com01Err.Ok Then
                                             With m_MeisaiInput_Souko
