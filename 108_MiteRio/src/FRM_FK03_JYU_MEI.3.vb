@@ -254,14 +254,14 @@ Partial Public Class FRM_FK03_JYU_MEI
             Exit Sub
         End If
 
-        ' When the root sheet has no parent, the parent grid is active and the line sheet is the
+        ' When the active sheet has no parent, the parent grid is active and the line sheet is the
         ' one under its active row. Otherwise the active line sheet's parent row is used.
-        If spd1.GetRootWorkbook.GetSheetView.Parent Is Nothing Then
+        If spd1.GetRootWorkbook.GetActiveWorkbook.GetSheetView.Parent Is Nothing Then
             '親アクティブ
             shtAhtiveSheet = Me.spd1_Main.GetChildView(Me.spd1_Main.ActiveRowIndex, 0)
             nRowIdx = Me.spd1_Main.ActiveRowIndex
         Else
-            shtAhtiveSheet = spd1.GetRootWorkbook.GetSheetView
+            shtAhtiveSheet = spd1.GetRootWorkbook.GetActiveWorkbook.GetSheetView
             nRowIdx = shtAhtiveSheet.ParentRowIndex
         End If
 
