@@ -34,6 +34,7 @@ Public Class D21Tests
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND JDATA_NO IN (992101, 992102)", 0, New SqlParameter("@kai", C_KAI))
         Next
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT21%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD LIKE 'ZT21%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M42_SIRSK WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT21%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
@@ -120,6 +121,39 @@ Public Class D21Tests
             Dim ed As Ctl_GcColorNum = CType(f.GetType().GetField("m_curEditor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Ctl_GcColorNum)
             Assert.Equal(GrapeCity.Win.Editors.ValueSignControl.Negative, ed.ValueSign)
         End Using
+    End Sub
+
+    ''' <summary>在庫を持たない商品（在庫要否 0）の明細で編集できない倉庫（項目7）に Space：倉庫参照で本社の別の倉庫 ZT21W を選んでも、倉庫は元のまま</summary>
+    <Fact>
+    Public Sub Space_SoukoNotEditable_KeepsWarehouse()
+        AddMasters()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, JIGYOU_CD, SIYO_KBN) VALUES (@kai, 'ZT21W', N'発注テスト倉庫', N'発注テスト倉庫', '0001', 1)",
+                                                  0, New SqlParameter("@kai", C_KAI))))
+        Dim before, after As String
+        Using f As New FRM_D21_001()
+            StartOrder(f, Date.Today.AddDays(7), 10D)
+            Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+            Dim sh As SheetView = CType(f.GetType().GetProperty("spd1_Main", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SheetView)
+            Assert.False(SpdComm.GetCellState_Editable(sh, info.Fld(7).Dan, info.Fld(7).Retu))
+            before = SpdComm.GetCellValue_String(sh, info.Fld(7).Dan, info.Fld(7).Retu).Trim
+            Invoke(f, "ShowEditor", info.Fld(7).Dan, info.Fld(7).Retu, False, False)
+            Dim ed As Control = CType(f.GetType().GetField("m_curEditor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Control)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        Dim dlg As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) TypeOf x Is FRM_FK02_002 AndAlso x.Visible)
+                        If dlg Is Nothing Then Return
+                        t.Stop()
+                        Dim grd As DataGridView = dlg.Controls.OfType(Of DataGridView).First()
+                        grd.CurrentCell = grd.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(0).Value).Trim = "ZT21W").Cells(0)
+                        dlg.Controls.OfType(Of Panel).First().Controls.OfType(Of Button).First(Function(b) b.Text = "選択").PerformClick()
+                    End Sub
+                t.Start()
+                Invoke(f, "txtEditorStr_Cd_KeyDown", ed, New KeyEventArgs(Keys.Space))
+            End Using
+            after = SpdComm.GetCellValue_String(sh, info.Fld(7).Dan, info.Fld(7).Retu).Trim
+        End Using
+        Assert.Equal(before, after)
     End Sub
 
     ''' <summary>
