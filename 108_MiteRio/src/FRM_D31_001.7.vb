@@ -346,9 +346,8 @@ Partial Public Class FRM_D31_001
                             strDnk = SpdComm.GetCellValue_String(spd1_Main, arrRcnt + m_SpdInfo.Fld(38).Dan, m_SpdInfo.Fld(38).Retu)
                             intDnki = FK07.FK07_GetDenkuIdx(m_DenkuSir, strDnk)
                             strTki = SpdComm.GetCellValue_String(spd1_Main, arrRcnt + m_SpdInfo.Fld(4).Dan, m_SpdInfo.Fld(4).Retu)
+                            retGTanka = SpdComm.GetCellValue_String(spd1_Main, arrRcnt + m_SpdInfo.Fld(12).Dan, m_SpdInfo.Fld(12).Retu)
 
-                            ' Unlike field 22, retGTanka is not read from field 12 first, so
-                            ' ShowSansyo receives the initial "P".
                             If FK18Sir.ShowSansyo(Me, m_Sirsk.CD.Trim(), strTki, m_Target.TUKA_CD, curTanG, retGTanka) = 0 Then
                                 curTanG = Math.Abs(curTanG) * m_DenkuSir(intDnki).TANKA_FUGO
                                 If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanG Then
