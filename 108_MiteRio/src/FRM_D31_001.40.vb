@@ -207,6 +207,12 @@ Partial Public Class FRM_D31_001
     ''' </summary>
     Private Sub bgwKousin_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwKousin.RunWorkerCompleted
         'DoWorkが終了したらキックされる
+        If e.Error IsNot Nothing Then
+            If m_BgKousin.ErrMsg <> "" Then
+                m_BgKousin.ErrMsg &= vbCrLf & vbCrLf
+            End If
+            m_BgKousin.ErrMsg &= e.Error.Message
+        End If
         RaiseEvent_AfterBgwKousin()
     End Sub
 
