@@ -546,6 +546,12 @@ Partial Public Class FRM_D06_001
 
         ' Runs on the UI thread, so the handler of the raised event may touch controls and show
         ' dialogs.
+        If e.Error IsNot Nothing Then
+            If Me.m_BgKousin.ErrMsg <> "" Then
+                Me.m_BgKousin.ErrMsg &= vbCrLf & vbCrLf
+            End If
+            Me.m_BgKousin.ErrMsg &= e.Error.Message
+        End If
         RaiseEvent_AfterBgwKousin()
 
     End Sub
