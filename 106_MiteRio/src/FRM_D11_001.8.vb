@@ -111,6 +111,7 @@ Partial Public Class FRM_D11_001
                                             "再度、受注明細検索画面で検索し、選択し直してください。"
                                         End If
                                         MessageBox.Show(sMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                        sMsg = ""
                                     End If
                                 Else
                                     m_MeisaiInput_JLineNo.Initialize()
