@@ -335,10 +335,10 @@ Partial Public Class FRM_D01_001
             New System.Diagnostics.StackTrace().GetFrame(0).
             GetMethod().Name
         Finally
-            ' No message text is set for an overflow here, so the weight becomes 0 without a
-            ' dialog.
             If blnOverflow Then
                 decCalc = 0
+                strErr = "重量の自動計算でオーバーフローしました。" & vbNewLine &
+                "数量、単位重量を再入力して下さい。"
             End If
 
             If strErr <> "" Then
