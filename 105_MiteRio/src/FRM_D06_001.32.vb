@@ -339,8 +339,6 @@ Partial Public Class FRM_D06_001
             ' stay within ±9,999,999. For example, 36 × 0.5 = 18.
             decCalc = COM07_RoundDecimal(PI_Sur * PI_TaniJur, gKetaJUR_SYOSU_CALC, Com07_RoundKbn.UpDown, False)
 
-            ' An out-of-range weight is replaced by 0 without any message. Only unexpected
-            ' exceptions are shown here.
             If decCalc < -9999999D OrElse _
                decCalc > 9999999D Then
                 ErrOver = True
@@ -357,6 +355,8 @@ Partial Public Class FRM_D06_001
         Finally
             If ErrOver = True Then
                 decCalc = 0
+                sErrMsg = "重量の自動計算でオーバーフローしました。" & vbCrLf & _
+                          "数量、単位重量を再入力して下さい。"
             End If
 
             If sErrMsg <> "" Then
