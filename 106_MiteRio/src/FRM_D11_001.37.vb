@@ -466,10 +466,10 @@ Partial Public Class FRM_D11_001
                             & .GetMethod.Name
             End With
         Finally
-            ' An overflow in the weight calculation only zeroes the weight. No message is set
-            ' here, so no warning is shown.
             If errOverFlow = True Then
                 tmpJur = 0
+                strMsg = "重量の自動計算でオーバーフローしました。" & vbCrLf & _
+                         "数量、単位重量を再入力して下さい。"
             End If
             If strMsg <> "" Then
                 MessageBox.Show(strMsg, C_GAMEN_NAME, MessageBoxButtons.OK, MessageBoxIcon.Warning)
