@@ -152,6 +152,34 @@ Public Class D31Tests
         Assert.Equal(3000D, CDec(ds.Tables("R21").Rows(0)("KIN")))
     End Sub
 
+    ''' <summary>
+    ''' 現金・伝票毎内税で同じ課税（Q2 10%）の明細 2行（2 個 × 500 円ずつ）：行の税は 1,000 × 10/110 の切捨て 90 ずつ、
+    ''' 伝票の税は 2,000 × 10/110 の切捨て 181。端数 1 は1行にだけ足され、明細の税の計は 181
+    ''' </summary>
+    <Fact>
+    Public Sub F5_CashInsideTax_AddsTheRoundingToOneLine()
+        AddMasters()
+        FK01.gcnnMain.RunSql("UPDATE M42_SIRSK SET GENKAKE_FL = 2, TAX_PROC_FL = 2 WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Dim msgs As List(Of String)
+        Using f As New FRM_D31_001()
+            Dim sh As SheetView = StartPurchase(f)
+            For i As Integer = 0 To 1
+                EnterHin(f, 2 * i, C_HIN)
+                sh.Cells(2 * i + 1, 10).Value = 2D
+                Invoke(f, "SpdInput_On_Sur", 2 * i, True)
+                sh.Cells(2 * i + 1, 13).Value = 500D
+                Invoke(f, "SpdInput_On_Tanka", 2 * i, True)
+            Next
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT COUNT(*) AS N, SUM(B.ZEI) AS ZEI FROM D31_SIR_HD H INNER JOIN D32_SIR_BD B ON B.KAISYA_CD = H.KAISYA_CD AND B.DATA_NO = H.DATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = @cd AND H.GENKAKE_FL = 2 AND H.TAX_PROC_FL = 2", ds, "T",
+                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))
+        Assert.True(CInt(ds.Tables("T").Rows(0)("N")) = 2, String.Join(" / ", msgs))
+        Assert.Equal(181D, CDec(ds.Tables("T").Rows(0)("ZEI")))
+    End Sub
+
     ''' <summary>在庫品の明細は商品の倉庫 0001 を持ち、その倉庫の受払（R31_SOUKO_HIN）に入庫 10 を書く</summary>
     <Fact>
     Public Sub F5_StockedProduct_CarriesItsWarehouseAndPostsTheStock()
