@@ -171,7 +171,7 @@ Partial Public Class FRM_D11_001
                                 'カレント行にヒットした単価を設定する
                                 curTanka = Math.Abs(curTanka) * m_Denku(curDenkuIdx).TANKA_FUGO
 
-                                If txtEditorNum.Value.Value <> curTanka Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curTanka Then
                                     txtEditorNum.Value = curTanka
                                     txtEditorNum.Modified = True
                                     CellUpdateFromEditor(Nothing)
@@ -200,7 +200,7 @@ Partial Public Class FRM_D11_001
                                 'カレント行にヒットした単価を設定する
                                 curGaiTanka = Math.Abs(curGaiTanka) * m_Denku(curDenkuIdx).TANKA_FUGO
 
-                                If txtEditorNum.Value.Value <> curGaiTanka Then
+                                If Not txtEditorNum.Value.HasValue OrElse txtEditorNum.Value.Value <> curGaiTanka Then
                                     txtEditorNum.Value = curGaiTanka
                                     txtEditorNum.Modified = True
                                     CellUpdateFromEditor(Nothing)
