@@ -400,8 +400,10 @@ Partial Public Class FRM_D33_001
                     RefreshTotal()
 
                     e.Handled = True
-                    ' Shift+Enter moves focus backward; Enter moves it forward.
-                    SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                    ' Shift+Enter moves focus backward; Enter moves it forward; leaving the field leaves focus alone.
+                    If Not m_blnHinCdValidating Then
+                        SetFocusToNextControl(Me, CType(sender, Control), Not e.Shift, CType(sender, Control).TabStop, True)
+                    End If
             End Select
 
         Catch ex As Exception
@@ -420,10 +422,18 @@ Partial Public Class FRM_D33_001
         txtHinCd_1_KeyDown(sender, New System.Windows.Forms.KeyEventArgs(Keys.Enter))
     End Sub
 
+    ' 品目コード検証中
+    Private m_blnHinCdValidating As Boolean = False
+
     Private Sub txtHinCd_1_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtHinCd_1.Validating, txtHinCd_2.Validating, txtHinCd_3.Validating, txtHinCd_4.Validating, txtHinCd_5.Validating, txtHinCd_6.Validating, txtHinCd_7.Validating, txtHinCd_8.Validating
         ' Leaving the field runs the same check and name fill as Enter, so codes typed without
-        ' pressing Enter are still resolved.
-        txtHinCd_1_KeyDown(sender, New System.Windows.Forms.KeyEventArgs(Keys.Enter))
+        ' pressing Enter are still resolved; focus goes where the user moved it.
+        m_blnHinCdValidating = True
+        Try
+            txtHinCd_1_KeyDown(sender, New System.Windows.Forms.KeyEventArgs(Keys.Enter))
+        Finally
+            m_blnHinCdValidating = False
+        End Try
     End Sub
 #End Region
 
