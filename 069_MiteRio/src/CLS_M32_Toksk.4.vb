@@ -355,7 +355,7 @@ exit_Renamed:
                 iLocal_RtnVal = 0
                 GoTo exit_Renamed
             End If
-            iRtn = FncLockChildRec(PI_Struct.SEQSK_CD, PO_ErrMsg)
+            iRtn = FncLockChildRec(PI_Struct.CD, PO_ErrMsg)
             ' 15 ends in success without running the UPDATE. Any other nonzero lock result returns
             ' -255 with that call's message, not its own code.
             If iRtn = 15 Then
