@@ -289,7 +289,7 @@ Partial Public Class CLS_D11_Uri
             strSql = strSql & "WHERE "
             strSql = strSql & " JSR.JDATA_NO = " & PI_JDataNo & " AND"
             strSql = strSql & " JSR.JMEI_SEQ = " & PI_JMeiSeq & " AND"
-            strSql = strSql & " JSR.KAISYA_CD = '" & FK01.gstrKaiCd & "' "
+            strSql = strSql & " JSR.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' "
 
             ds = New DataSet
             Rtn = FK01.gcnnMain.ExecuteAdapter(strSql, ds, "")
