@@ -175,6 +175,65 @@ Public Class D33Tests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' 都度締の仕入先：計上済みの経費伝票（関税 1,500・消費税 150）を修正（F8）で開いて保存すると、決済予定は 1,650 で作り直される（消費税は一度だけ）
+    ''' </summary>
+    <Fact>
+    Public Sub F8_SaveForPerTransactionSupplier_SchedulesTheTaxOnce()
+        AddMasters()
+        Dim sirDenNo As Integer = AddPurchaseThroughD31()
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql("UPDATE M42_SIRSK SET SIME_TYPE = @tudo, KAISYU_CD_TUDO = '0001' WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd", 0,
+                                                  New SqlParameter("@tudo", CInt(FKDef.genmSimeType.Tudo)), New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR))))
+        Using f As New FRM_D33_001()
+            f.Show()
+            Application.DoEvents()
+            Dim sir As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirskCd")
+            sir.Text = C_SIR
+            sir.Modified = True
+            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+            Application.DoEvents()
+            Dim sdn As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtSirDenNo")
+            sdn.Text = CStr(sirDenNo)
+            sdn.Modified = True
+            Validate(f, "txtSirDenNo_Validating", sdn)
+            Dim hin As Ctl_GcCdBox = Ctl(Of Ctl_GcCdBox)(f, "txtHinCd_1")
+            hin.Text = C_KEI
+            hin.Modified = True
+            Validate(f, "txtHinCd_1_Validating", hin)
+            Dim kin As Ctl_GcColorNum = Ctl(Of Ctl_GcColorNum)(f, "txtKin_1")
+            kin.Value = 1500D
+            kin.Modified = True
+            Validate(f, "txtKin_1_Validating", kin)
+            Ctl(Of Button)(f, "btnSaihaifu").PerformClick()
+            Dim tan As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtTanCd")
+            tan.Text = "9999"
+            tan.Modified = True
+            Validate(f, "txtTanCd_Validating", tan)
+            Ctl(Of Ctl_GcColorNum)(f, "txtZei").Value = 150D
+            WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        Dim ds As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT DATA_NO, DEN_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD = @cd AND DEN_NO <> @no", ds, "D33",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_SIR), New SqlParameter("@no", sirDenNo)))
+        Dim dataNo As Integer = CInt(ds.Tables("D33").Rows(0)("DATA_NO"))
+        Dim msgs As List(Of String)
+        Using f As New FRM_D33_001()
+            f.Show()
+            Application.DoEvents()
+            Invoke(f, "SubF8Syori")
+            Dim dn As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNo")
+            dn.Text = CStr(ds.Tables("D33").Rows(0)("DEN_NO"))
+            dn.Modified = True
+            Validate(f, "txtDenNo_Validating", dn)
+            msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+        End Using
+        Dim yt As New DataSet
+        Assert.Equal(0, FK01.gcnnMain.ExecuteAdapter("SELECT SUM(KAISYU_KIN) AS KIN FROM R23_KESAI_YOTEI WHERE KAISYA_CD = @kai AND DATA_NO = @dn", yt, "R23",
+                                                     New SqlParameter("@kai", C_KAI), New SqlParameter("@dn", dataNo)))
+        Assert.True(Not IsDBNull(yt.Tables("R23").Rows(0)("KIN")), String.Join(" / ", msgs))
+        Assert.Equal(1650D, CDec(yt.Tables("R23").Rows(0)("KIN")))
+    End Sub
+
     ''' <summary>画面を出して仕入先を入れて Enter、担当者で F4：開いた参照画面（FRM_FK02_002）に PI_Answer で答える</summary>
     Private Shared Sub TanCdF4(ByVal f As FRM_D33_001, ByVal PI_Answer As Action(Of Form))
         f.Show()
