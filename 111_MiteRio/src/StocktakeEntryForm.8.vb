@@ -544,6 +544,7 @@ MakeBdList_Exit:
 
             ' Makes sure a failed write without its own text still shows a message.
             If m_BgKousin.Result <> bgKousinResult.Ok AndAlso _
+                m_BgKousin.Result <> bgKousinResult.Warikomi AndAlso _
                 m_BgKousin.ErrMsg = "" Then
                 m_BgKousin.ErrMsg = "バックグラウンド処理でエラーが発生しました。"
             End If
