@@ -289,6 +289,8 @@ Partial Public Class ProductionInputForm
                 AndAlso CType(m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> ButtonVisibility.NotShown Then
                 'GcColorText はﾄﾞﾛｯﾌﾟﾀﾞｳﾝﾘｽﾄを表示させる為に値の設定が必要（値は何でも良い）
                 CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+            ElseIf m_curEditor Is txtEditorStr_Cd OrElse m_curEditor Is txtEditorStr_Nm Then
+                CType(m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
             End If
 
             If Not m_curEditor Is Nothing Then
