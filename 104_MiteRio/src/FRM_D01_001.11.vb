@@ -535,12 +535,14 @@ Partial Public Class FRM_D01_001
                     End If
             End Select
             ' This runs after the Select, so any text editor that ends up with a visible lookup
-            ' button accepts drops. It only ever sets AllowDrop to True.
+            ' button accepts drops, and one with the button hidden does not.
             If m_curEditor Is Me.txtEditorStr_Cd OrElse m_curEditor Is Me.txtEditorStr_Nm Then
                 '参照ボタンがある場合、許可
                 If CType(Me.m_curEditor, Ctl_GcColorText).SideButtons.Count > 0 Then
                     If CType(Me.m_curEditor, Ctl_GcColorText).SideButtons(0).Visible <> ButtonVisibility.NotShown Then
                         CType(Me.m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = True
+                    Else
+                        CType(Me.m_curEditor, Ctl_GcColorText).DropDown.AllowDrop = False
                     End If
                 End If
             End If
