@@ -252,9 +252,9 @@ Partial Public Class FRM_F92_001
                             'メール送信
                             Try
                                 Using smtpMail As New MailKit.Net.Smtp.SmtpClient
-                                    '自己証明書をOKとする
+                                    '検証エラーのない証明書のみ許可
                                     smtpMail.ServerCertificateValidationCallback =
-                                        Function(s, c, h, a) True
+                                        Function(s, c, h, a) a = System.Net.Security.SslPolicyErrors.None
 
                                     Select Case m_WRMailInfo.MAIL_SECURITY
                                         Case 1
@@ -476,9 +476,9 @@ Ng_Next:
                             'メール送信
                             Try
                                 Using smtpMail As New MailKit.Net.Smtp.SmtpClient
-                                    '自己証明書をOKとする
+                                    '検証エラーのない証明書のみ許可
                                     smtpMail.ServerCertificateValidationCallback =
-                                        Function(s, c, h, a) True
+                                        Function(s, c, h, a) a = System.Net.Security.SslPolicyErrors.None
 
                                     Select Case m_WRMailInfo.MAIL_SECURITY
                                         Case 1
