@@ -270,10 +270,12 @@ Partial Public Class FRM_D06_001
             bEntryOk = True
 
             'マスタ等の起動
-            If System.Diagnostics.Process.Start(strExePath, strCmd) Is Nothing Then
+            Dim mstProc As Process = System.Diagnostics.Process.Start(strExePath, strCmd)
+            If mstProc Is Nothing Then
                 strErrMsg = "『" & PI_MstPgName & "』の起動に失敗しました。"
                 GoTo exit_sub
             End If
+            mstProc.Dispose()
             bRunOk = True
 
             bgwKick_NoWait.RunWorkerAsync()
