@@ -701,13 +701,12 @@ Partial Public Class FRM_D11_001
 
             'データセット
 
-            PO_GenZaiko.JituSur = usrFK11_RuikeiSum.SUR                     '実在庫数量
-            PO_GenZaiko.JituJur = usrFK11_RuikeiSum.JUR                     '実在庫重量
+            PO_GenZaiko.JituSur = usrFK11_ZaikoM.ST_KAZN_SUR + usrFK11_RuikeiSum.SUR                     '実在庫数量
+            PO_GenZaiko.JituJur = usrFK11_ZaikoM.ST_KAZN_JUR + usrFK11_RuikeiSum.JUR                     '実在庫重量
 
-            ' Available quantity is the opening balance plus the net movement minus order backlog,
-            ' so JituSur excludes ST_KAZN_SUR while YukoSur includes it. For example, opening 100,
-            ' movement -30, lot lines on this slip 5, open orders 20 and excluded-line orders 4
-            ' give JituSur -35 and YukoSur 100 - 35 - 24 = 41.
+            ' Available quantity is the opening balance plus the net movement minus order backlog.
+            ' For example, opening 100, movement -30, lot lines on this slip 5, open orders 20 and
+            ' excluded-line orders 4 give JituSur 65 and YukoSur 100 - 35 - 24 = 41.
             PO_GenZaiko.YukoSur = usrFK11_ZaikoM.ST_KAZN_SUR + usrFK11_RuikeiSum.SUR - decJyuSur        '有効在庫数量
             PO_GenZaiko.YukoJur = usrFK11_ZaikoM.ST_KAZN_JUR + usrFK11_RuikeiSum.JUR - decJyuJur        '有効在庫重量
 
