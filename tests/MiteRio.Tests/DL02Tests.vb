@@ -164,4 +164,32 @@ Public Class DL02Tests
         FK01.gcnnMain.ExecuteAdapter("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @kai AND PG_ID = 'DL02' AND UNYO_KEY = 'SUR_INJI_DEC_ZERO'", ds, "T", New SqlParameter("@kai", C_KAI))
         Assert.Equal("1", CStr(ds.Tables("T").Rows(0)(0)).Trim)   'radSurDecInjiZero は enmInjiDecimalZero.Zero（1）
     End Sub
+
+    <Fact>
+    Public Sub DetailOk_KeepsTheKeyThePrintOnOffIsSavedUnder()
+        AddOrder()
+        Using f As New FRM_DL02_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtTokskCd").Text = "ZD02"
+            Ctl(Of CheckBox)(f, "chkInsatuSyukka").Checked = False
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                            If frm Is f OrElse Not frm.Visible OrElse TypeOf frm Is FRM_COM09_001 OrElse frm.Tag IsNot Nothing Then Continue For
+                            Dim box As Form = frm
+                            box.Tag = "done"
+                            box.BeginInvoke(New Action(Sub() If TypeOf box Is ShippingDetailForm Then Ctl(Of Button)(box, "btnOk").PerformClick() Else box.Close()))
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(f, "btnSyosai").PerformClick()
+            End Using
+            f.Close()
+        End Using
+        Dim v As String = ""
+        Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "FRM_DL02_001", "ZenkaiInsatuOn_Syukka", v)
+        Assert.Equal("0", v)
+    End Sub
 End Class
