@@ -598,7 +598,7 @@ Module MDL_F01_Hin
                     If KomokuValue.Substring(0, 1) = """" Then
                         KomokuValue = KomokuValue.Substring(1)
                     End If
-                    If KomokuValue.Substring(KomokuValue.Length - 1, 1) = """" Then
+                    If KomokuValue <> "" AndAlso KomokuValue.Substring(KomokuValue.Length - 1, 1) = """" Then
                         KomokuValue = KomokuValue.Substring(0, KomokuValue.Length - 1)
                     End If
                 End If
