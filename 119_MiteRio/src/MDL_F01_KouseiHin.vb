@@ -271,7 +271,7 @@ Catch_Ward:
                     If strItem.Substring(0, 1) = Chr(34) Then
                         strItem = strItem.Substring(1)
                     End If
-                    If strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
+                    If strItem <> "" AndAlso strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
                         strItem = strItem.Substring(0, strItem.Length - 1)
                     End If
                 End If
@@ -392,7 +392,7 @@ Catch_Ward:
                     If strItem.Substring(0, 1) = Chr(34) Then
                         strItem = strItem.Substring(1)
                     End If
-                    If strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
+                    If strItem <> "" AndAlso strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
                         strItem = strItem.Substring(0, strItem.Length - 1)
                     End If
                 End If
