@@ -261,7 +261,7 @@ PROC_EXIT:
                     If Dat.Substring(0, 1) = """" Then
                         Dat = Dat.Substring(1)
                     End If
-                    If Dat.Substring(Dat.Length - 1, 1) = """" Then
+                    If Dat <> "" AndAlso Dat.Substring(Dat.Length - 1, 1) = """" Then
                         Dat = Dat.Substring(0, Dat.Length - 1)
                     End If
                 End If
