@@ -557,7 +557,7 @@ Module MDL_F01_Sirsk
                     If strVal.Substring(0, 1) = """" Then
                         strVal = strVal.Substring(1)
                     End If
-                    If strVal.Substring(strVal.Length - 1, 1) = """" Then
+                    If strVal <> "" AndAlso strVal.Substring(strVal.Length - 1, 1) = """" Then
                         strVal = strVal.Substring(0, strVal.Length - 1)
                     End If
                 End If
