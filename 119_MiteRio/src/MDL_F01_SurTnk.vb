@@ -332,7 +332,7 @@ Module MDL_F01_SurTnk
                     If tmpDat.Substring(0, 1) = """" Then
                         tmpDat = tmpDat.Substring(1)
                     End If
-                    If tmpDat.Substring(tmpDat.Length - 1, 1) = """" Then
+                    If tmpDat <> "" AndAlso tmpDat.Substring(tmpDat.Length - 1, 1) = """" Then
                         tmpDat = tmpDat.Substring(0, tmpDat.Length - 1)
                     End If
                 End If
