@@ -542,7 +542,7 @@ PROC_EXIT:
                         strVal = strVal.Substring(1)
                     End If
 
-                    If strVal.Substring(strVal.Length - 1, 1) = """" Then
+                    If strVal <> "" AndAlso strVal.Substring(strVal.Length - 1, 1) = """" Then
                         strVal = strVal.Substring(0, strVal.Length - 1)
                     End If
                 End If
