@@ -250,7 +250,7 @@ Exit_Function:
                     If tmp.Substring(0, 1) = DICOM_DBLQUOTE Then
                         tmp = tmp.Substring(1)
                     End If
-                    If tmp.Substring(tmp.Length - 1, 1) = DICOM_DBLQUOTE Then
+                    If tmp <> "" AndAlso tmp.Substring(tmp.Length - 1, 1) = DICOM_DBLQUOTE Then
                         tmp = tmp.Substring(0, tmp.Length - 1)
                     End If
                 End If
