@@ -242,7 +242,7 @@ Module MDL_F01_TukaTnk
                     ' "USD" becomes USD. Splitting happens before this, so in comma mode a
                     ' quoted value that contains a comma is already split into two columns.
                     If obj.Substring(0, 1) = """" Then obj = obj.Substring(1)
-                    If obj.Substring(obj.Length - 1, 1) = """" Then obj = obj.Substring(0, obj.Length - 1)
+                    If obj <> "" AndAlso obj.Substring(obj.Length - 1, 1) = """" Then obj = obj.Substring(0, obj.Length - 1)
                 End If
 
                 Select Case m_arrID(i)
