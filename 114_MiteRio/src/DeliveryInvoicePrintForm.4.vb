@@ -302,6 +302,7 @@ Partial Public Class DeliveryInvoicePrintForm
             Dim FRM_FK31 As New CsvExportForm(CsvExportForm.genmFK31_target.Nouhin)
             FRM_FK31.SourceTable = MDL_DL11_Main.m_dtPrintOn
             FRM_FK31.ShowDialog(Me)
+            FRM_FK31.Dispose()
 
         Catch ex As Exception
             Dim objStackTrace As New System.Diagnostics.StackTrace()
