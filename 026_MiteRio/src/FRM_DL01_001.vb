@@ -298,7 +298,7 @@ Public Class FRM_DL01_001
                     If ConnectToWebReportDB(sErr) <> 0 Then
                         MessageBox.Show("WebReportデータベースに接続できません。" & vbCrLf &
                                         "アップロード処理はスキップします。", C_XLS_SHEET_NM_COMMON, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                    ElseIf GetWRUser(CType(m_dtDenpyo.Rows(0)("WR_USER_NAME"), String).Trim, sErr) = 0 Then
+                    ElseIf m_dtDenpyo.Rows.Count > 0 AndAlso GetWRUser(CType(m_dtDenpyo.Rows(0)("WR_USER_NAME"), String).Trim, sErr) = 0 Then
                         If m_Joken.WrOn_Mitumori_Sd Then    '※現状WR連携は見積書のみなので見積書決め打ちで良しとする
                             If MessageBox.Show("電子帳簿「見積書（正）」をアップロードしますか？", C_XLS_SHEET_NM_COMMON,
                                     MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
