@@ -140,6 +140,28 @@ Public Class DL46Tests
     End Sub
 
     <Fact>
+    Public Sub F11_TenLines_TheTenthOpensTheSecondPage()
+        '品コード・品名２を印字する 3 行明細（既定）は 1 ページ 9 件（ひな形の明細欄 15～41 行目）。10 件目は次のページ（71 行目から）の明細欄の先頭に出ること
+        For seq As Integer = 3 To 10
+            Sql("INSERT INTO D22_HTU_BD (KAISYA_CD, HDATA_NO, HMEI_SEQ, LINE_NO, DENKU_CD, HIN_CD, HIN_NM1, SUR, TANI_NM, GAI_TANKA, GAI_KIN, G_TANKA_FL, CNTER) " &
+                "VALUES (@kai, @no, @seq, @seq, '310', 'ZT46H1', @nm, 1, 'pcs', 1, 1, 0, 0)",
+                New SqlParameter("@no", C_HDATA_NO), New SqlParameter("@seq", seq), New SqlParameter("@nm", "Part " & seq))
+        Next
+        Using f As FRM_DL46_001 = OpenAndSearch()
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdBody").ActiveSheet
+            sh.ClearSelection()
+            sh.AddSelection(0, 0, 1, sh.ColumnCount)
+            Assert.Equal(New String() {"出力しました"}, WithMessagesAndPreviews(f, Sub() f.btnF11.PerformClick()).ToArray)
+        End Using
+        Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "PURCHASE ORDER(ZT Trading_発注No" & C_HDATA_NO & ").xlsx")))
+            Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
+            Dim rowOf = Function(v As String) ws.Cells.First(Function(c) CStr(c.Text).Trim = v).Start.Row
+            Assert.Equal(15 + 8 * 3, rowOf("Part 9"))
+            Assert.Equal(70 + 15, rowOf("Part 10"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub F11_WithNothingSelected_IsRefused()
         Using f As FRM_DL46_001 = OpenAndSearch()
             Ctl(Of FpSpread)(f, "spdBody").ActiveSheet.ClearSelection()
