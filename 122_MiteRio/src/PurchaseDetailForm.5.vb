@@ -448,19 +448,21 @@ PROC_EXIT:
                                           FK01.gstrMyTmpDirNm & "\" & "発注明細表", _
                                           strDefaultPrinter)
 
-            ' The document name must match the name given to Report.Start in PrintDataHyo.
-            frmPrvw.SetDocument(XlsxReport1.GetDocument("発注明細表"))
+            Try
+                ' The document name must match the name given to Report.Start in PrintDataHyo.
+                frmPrvw.SetDocument(XlsxReport1.GetDocument("発注明細表"))
 
-            If chkPreview.Checked = True Then
-                '画面に表示を行う
-                frmPrvw.ShowDialog(Me)
-            Else
-                '直接印刷
-                frmPrvw.PrintDirect()
-            End If
-
-            frmPrvw.Dispose()
-            frmPrvw = Nothing
+                If chkPreview.Checked = True Then
+                    '画面に表示を行う
+                    frmPrvw.ShowDialog(Me)
+                Else
+                    '直接印刷
+                    frmPrvw.PrintDirect()
+                End If
+            Finally
+                frmPrvw.Dispose()
+                frmPrvw = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
