@@ -395,14 +395,17 @@ Partial Public Class PurchaseDetailForm
             Dim frmPreview As New FRM_COM01_Preview("仕入明細表", _
                                                    gstrMyTmpDirNm & "\仕入明細表", _
                                                    strWanPrinterNm)
-            frmPreview.SetDocument(XlsxReport1.GetDocument("仕入明細表"))
-            If chkPreview.Checked = True Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-            frmPreview.Dispose()
-            frmPreview = Nothing
+            Try
+                frmPreview.SetDocument(XlsxReport1.GetDocument("仕入明細表"))
+                If chkPreview.Checked = True Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End Try
 
         Catch ex As Exception
             Dim objStackTrace As New StackTrace
