@@ -283,8 +283,8 @@ PROC_EXIT:
                 Exit Sub
             End If
 
-            ' On Cancel the dialog is not disposed here; Finally closes it and restores the F9
-            ' button.
+            ' On Cancel the dialog is not disposed here; Finally closes and disposes it and
+            ' restores the F9 button.
             frm001.Dispose()
             frm001 = Nothing
 
@@ -375,6 +375,7 @@ PROC_EXIT:
             Try
                 If frm001 IsNot Nothing Then
                     frm001.Close()
+                    frm001.Dispose()
                     frm001 = Nothing
                 End If
             Catch ex As Exception
