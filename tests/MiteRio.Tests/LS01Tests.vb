@@ -12,6 +12,7 @@ Imports Xunit
 ''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。LS01 の保存条件の行は後で消す。
 ''' 集計（F1）の受注No-行No は受注のある明細だけに出る（受注No が空白だけの明細は空）。仕入先 ZT43 と発注（データNo 990431）、
 ''' 受注明細（データNo 990437）を作り、後で消す。
+''' 外貨を使わない設定では、詳細設定の外貨金額の範囲の「～」も入力欄と一緒に隠れる。
 ''' </summary>
 <Collection("FK01")>
 Public Class LS01Tests
@@ -78,6 +79,34 @@ Public Class LS01Tests
                 Assert.Equal(0, ds.Tables("C15").Rows.Count)
             End Using
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Dialog_WithoutForeignCurrency_HidesTheForeignAmountRangeMark()
+        Dim asm As Assembly = Assembly.LoadFrom(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(LS01Tests).Assembly.Location), "FkHb_LS01.exe"))
+        Dim saved As Integer = FK01.gunyGAIKOKU_RIYO
+        FK01.gunyGAIKOKU_RIYO = 0
+        Try
+            Dim f As Form = Nothing
+            WithMessages(Nothing, Sub() f = CType(Activator.CreateInstance(asm.GetType("MiteRio.PurchaseDetailForm")), Form), Sub(texts)
+                                                                                                                              End Sub)
+            Using f
+                f.Show()
+                Application.DoEvents()
+                Using d As Form = CType(Activator.CreateInstance(asm.GetType("MiteRio.DetailEntryForm"), Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text), Form)
+                    d.Show()
+                    '外貨金額の欄のあるタブを開く
+                    Dim page As TabPage = Ctl(Of TabPage)(d, "TabPage2")
+                    CType(page.Parent, TabControl).SelectedTab = page
+                    Application.DoEvents()
+                    Assert.True(Ctl(Of Control)(d, "pnlTab2").Visible)
+                    Assert.False(Ctl(Of Control)(d, "txtGaiKinTo").Visible)
+                    Assert.False(Ctl(Of Label)(d, "lblGaiKin_Kin").Visible)
+                End Using
+            End Using
+        Finally
+            FK01.gunyGAIKOKU_RIYO = saved
+        End Try
     End Sub
 
     <Fact>
