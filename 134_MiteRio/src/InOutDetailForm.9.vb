@@ -568,6 +568,7 @@ Partial Public Class InOutDetailForm
         Export_ExcelDirect = -255
 
         Dim intRow As Integer
+        Dim Pac As OfficeOpenXml.ExcelPackage = Nothing
 
         Try
 
@@ -587,7 +588,7 @@ Partial Public Class InOutDetailForm
             '対象件数を設定し、プログレスバーを表示する
             Call m_frmSyori.SetBarValue(PI_ds.Tables(0).Rows.Count, 0, 0)
 
-            Dim Pac As New OfficeOpenXml.ExcelPackage(Fi)
+            Pac = New OfficeOpenXml.ExcelPackage(Fi)
             Dim Ws As OfficeOpenXml.ExcelWorksheet = Pac.Workbook.Worksheets.Add("Sheet1")
 
             'ヘッダを設定
@@ -726,6 +727,8 @@ Partial Public Class InOutDetailForm
                     Call m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
+
+                If Pac IsNot Nothing Then Pac.Dispose()
 
             Catch ex As Exception
                 '無視
