@@ -512,6 +512,7 @@ Partial Public Class ProductionDetailForm
         Dim intDSCol As Integer             'データセットのカラム位置
         Dim intRecIdx As Integer            'データセットインデックス
         Dim wRIdx As Integer                '行インデックス
+        Dim pck As OfficeOpenXml.ExcelPackage = Nothing
 
         Export_ExcelDirect = -255
 
@@ -542,7 +543,7 @@ Partial Public Class ProductionDetailForm
             m_frmSyori.SetBarValue(PI_ds.Tables(0).Rows.Count, 0, 0)
 
             '初期処理中メッセージ END
-            Dim pck As New OfficeOpenXml.ExcelPackage(filXls)
+            pck = New OfficeOpenXml.ExcelPackage(filXls)
             Dim wSheet As ExcelWorksheet
 
             wSheet = pck.Workbook.Worksheets.Add("Sheet1") '新しいシートを作ります。
@@ -652,6 +653,7 @@ Partial Public Class ProductionDetailForm
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
                 End If
+                If pck IsNot Nothing Then pck.Dispose()
             Catch ex As Exception
 
             End Try
