@@ -571,6 +571,7 @@ Partial Public Class CompletedGoodsLotForm
                 ClearIniWidth()
             End With
         End If
+        frm.Dispose()
     End Sub
     Private Sub btnMoveLeft_Click(sender As Object, e As EventArgs) Handles btnMoveLeft.Click
         Dim strErrMsg As String = ""
