@@ -223,7 +223,7 @@ Partial Public Class InOutDetailForm
             If frmExport.ShowDialog(Me) <> Windows.Forms.DialogResult.OK Then
                 Exit Sub
             End If
-            ' The dialog is disposed here only after OK. On cancel, Finally closes it.
+            ' The dialog is disposed here only after OK. On cancel, Finally closes and disposes it.
             frmExport.Dispose()
             frmExport = Nothing
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
@@ -297,6 +297,7 @@ Partial Public Class InOutDetailForm
             Try
                 If Not frmExport Is Nothing Then
                     frmExport.Close()
+                    frmExport.Dispose()
                     frmExport = Nothing
                 End If
             Catch ex As Exception
@@ -361,15 +362,17 @@ Partial Public Class InOutDetailForm
             End If
             ' Output for the preview goes under the temp folder using the report name.
             frmPreView = New FRM_COM01_Preview("入出庫明細表", gstrMyTmpDirNm & "\入出庫明細表", strUsePrinterName)
-            frmPreView.SetDocument(XlsxReport1.GetDocument("入出庫明細表"))
-            If chkPreview.Checked Then
-                frmPreView.ShowDialog(Me)
-            Else
-                frmPreView.PrintDirect()
-            End If
-
-            frmPreView.Dispose()
-            frmPreView = Nothing
+            Try
+                frmPreView.SetDocument(XlsxReport1.GetDocument("入出庫明細表"))
+                If chkPreview.Checked Then
+                    frmPreView.ShowDialog(Me)
+                Else
+                    frmPreView.PrintDirect()
+                End If
+            Finally
+                frmPreView.Dispose()
+                frmPreView = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As New StackTrace()
