@@ -236,8 +236,8 @@ Partial Public Class ProductionDetailForm
 
             frmSubSyokiti = New FRM_FK12_001("LZ62", "生産明細表")
             SyoriBtnChg(FRM_COM01_001.SyoriBtnIdxCom.F9, FRM_COM01_001.SyoriBtnState.InUse)
-            ' On cancel, Exit Sub still runs Finally, which resets the F9 button and closes the
-            ' dialog.
+            ' On cancel, Exit Sub still runs Finally, which resets the F9 button and closes and
+            ' disposes the dialog.
             If frmSubSyokiti.ShowDialog(Me) <> DialogResult.OK Then
                 Exit Sub
             End If
@@ -309,6 +309,7 @@ Partial Public Class ProductionDetailForm
             Try
                 If Not frmSubSyokiti Is Nothing Then
                     frmSubSyokiti.Close()
+                    frmSubSyokiti.Dispose()
                     frmSubSyokiti = Nothing
                 End If
             Catch ex As Exception
@@ -375,17 +376,19 @@ Partial Public Class ProductionDetailForm
 
             'エクセル印刷分
             Dim frmPrv As New FRM_COM01_Preview("生産明細表", gstrMyTmpDirNm & "\生産明細表", strPrinterNm)
-            frmPrv.SetDocument(XlsxReport1.GetDocument("生産明細表"))
+            Try
+                frmPrv.SetDocument(XlsxReport1.GetDocument("生産明細表"))
 
-            If chkPreview.Checked = True Then
-                frmPrv.ShowDialog(Me)
-            Else
-                '印刷
-                frmPrv.PrintDirect()
-            End If
-
-            frmPrv.Dispose()
-            frmPrv = Nothing
+                If chkPreview.Checked = True Then
+                    frmPrv.ShowDialog(Me)
+                Else
+                    '印刷
+                    frmPrv.PrintDirect()
+                End If
+            Finally
+                frmPrv.Dispose()
+                frmPrv = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
