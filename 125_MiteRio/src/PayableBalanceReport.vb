@@ -868,6 +868,7 @@ Module PayableBalanceReport
             ' Cleared first because FncMakeWk2_FromWk1 only inserts.
             SQL.Append("DELETE FROM WLS30_KAIKAKE_2 WHERE TANID = '" & gstrTanmatu & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
             If gcnnMain.RunSql(SQL.ToString, 0) < 0 Then
+                PO_ErrMsg = "ワークテーブルのクリアに失敗しました"
                 Exit Function           '失敗
             End If
 
