@@ -235,7 +235,7 @@ Partial Public Class FRM_LS31_001
                                         .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin + GenOff + CDec(PI_row("SHA_KIN"))
 
                                     ElseIf CInt(PI_row("MHAR_FUGO")) = -1 Then
-                                        .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeShaKin - GenOff - CDec(PI_row("SHA_KIN"))
+                                        .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin - GenOff - CDec(PI_row("SHA_KIN"))
 
                                     Else
                                         .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan
@@ -248,7 +248,7 @@ Partial Public Class FRM_LS31_001
                                         .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin + GenOff + CDec(PI_row("SHA_KIN"))
 
                                     ElseIf CInt(PI_row("MHAR_FUGO")) = -1 Then
-                                        .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeShaKin - GenOff - CDec(PI_row("SHA_KIN"))
+                                        .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin - GenOff - CDec(PI_row("SHA_KIN"))
                                     Else
                                         .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan
                                     End If
@@ -260,7 +260,7 @@ Partial Public Class FRM_LS31_001
                                         .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin + GenOff + CDec(PI_row("SHA_KIN"))
 
                                     ElseIf CInt(PI_row("MHAR_FUGO")) = -1 Then
-                                        .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeShaKin - GenOff - CDec(PI_row("SHA_KIN"))
+                                        .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeShaKin - GenOff - CDec(PI_row("SHA_KIN"))
 
                                     Else
                                         .Cell("**残高_前払", 0, RowIdx).Value = m_denKei.MaeStartZan
