@@ -121,6 +121,7 @@ Public Module FK03Mit
                 ' The reference is then dropped, and the next ShowSansyo builds a new form.
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 m_SansyoForm = Nothing
             End If
         Catch ex As Exception
