@@ -121,10 +121,9 @@ Public Module FK03Htu
     Public Sub EndSansyo()
         Try
             If Not (m_SansyoForm Is Nothing) Then
-                '自身でForm.Close()を実行した場合にはForm.Disposeが実行されるため
-                'ShowSansyoに制御が戻ってきた時 m_SansyoFormオブジェクトはDisposeされている
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 ' Clearing the reference makes the next ShowSansyo create a new form.
                 m_SansyoForm = Nothing
             End If
