@@ -306,6 +306,7 @@ Public Module FK03Nyk
                 ' run.
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 m_SansyoForm = Nothing
             End If
 
