@@ -271,6 +271,7 @@ Public Module FK03Nsk
                 ' Clearing m_SansyoForm makes the next ShowSansyo build a new form.
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 m_SansyoForm = Nothing
             End If
 
