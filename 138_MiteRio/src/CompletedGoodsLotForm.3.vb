@@ -167,6 +167,9 @@ Partial Public Class CompletedGoodsLotForm
     Private Sub btnHozonUwagaki_Click(sender As Object, e As EventArgs) Handles btnHozonUwagaki.Click
         Dim strErrMsg As String = ""
         Try
+            'エラーチェック
+            If ErrCheck(strErrMsg) < 0 Then Exit Sub
+
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
