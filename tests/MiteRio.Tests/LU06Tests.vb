@@ -70,4 +70,27 @@ Public Class LU06Tests
             Assert.DoesNotContain("Z27-1", texts)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Search_WithQuoteInProjectName_ListsThatSlip()
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE D06_JYU_HD SET KENMEI = @nm WHERE KAISYA_CD = @kai AND JDATA_NO = 990002", 0,
+            New SqlParameter("@nm", "O'Neil 邸"), New SqlParameter("@kai", C_KAI)))
+        Using f As New FRM_LU06_001()
+            f.Show()
+            Application.DoEvents()
+            Using d As New LookupConditionForm(Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text)
+                d.Show()
+                Application.DoEvents()
+                Ctl(Of Ctl_GcColorText)(d, "txtKenmei").Text = "O'Neil"
+                Ctl(Of Button)(d, "btnOk").PerformClick()
+                Assert.Equal(DialogResult.OK, d.DialogResult)
+            End Using
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim texts = Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 1).Text.Trim()).ToList()
+            Assert.Contains("Z27-2", texts)
+            Assert.DoesNotContain("Z27-1", texts)
+        End Using
+    End Sub
 End Class
