@@ -75,7 +75,7 @@ Partial Public Class SalesAnalysisForm
             spdMain.Dock = DockStyle.Fill
 
             ' スプレッドの初期定義処理
-            If SetSpdDefine() <> 0 Then Exit Sub
+            If SetSpdDefine() <> 0 Then Me.DialogResult = DialogResult.Abort : Exit Sub
 
             m_tabPageManager = New TabPageManager(Me.tabMain)
 
