@@ -81,6 +81,7 @@ Partial Public Class FRM_LS34_001
 
             ' スプレッドの初期設定
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
