@@ -56,16 +56,18 @@ Partial Public Class FRM_LS34_001
 
             ' The document name must match the name given to Report.Start in PrintData, or the
             ' wrong document is fetched.
-            dlg.SetDocument(XlsxReport1.GetDocument("未払金元帳"))
+            Try
+                dlg.SetDocument(XlsxReport1.GetDocument("未払金元帳"))
 
-            If (chkPreview.Checked = True) Then
-                dlg.ShowDialog(Me)
-            Else
-                dlg.PrintDirect()
-            End If
-
-            dlg.Dispose()
-            dlg = Nothing
+                If (chkPreview.Checked = True) Then
+                    dlg.ShowDialog(Me)
+                Else
+                    dlg.PrintDirect()
+                End If
+            Finally
+                dlg.Dispose()
+                dlg = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As New StackTrace()
