@@ -109,6 +109,21 @@ Public Class LU41Tests
     End Sub
 
     <Fact>
+    Public Sub Search_ByDepartmentWithBusinessFilter_RanksTheDepartments()
+        Sql("UPDATE D11_URI_HD SET BUKA_CD = '0001', JIGYOU_CD = '0001' WHERE KAISYA_CD = @kai AND DATA_NO BETWEEN 994101 AND 994103")
+        Using f As New SalesAnalysisForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboTyohyo").SelectedIndex = 0     '順位表
+            Ctl(Of Ctl_GcColorCombo)(f, "cboSyukei").SelectedIndex = 5     '部課別
+            Ctl(Of Ctl_GcCdBox)(f, "txtBassui").Text = "0001"              '事業所で抜粋
+            Assert.Empty(Search(f, New Date(2098, 11, 1), New Date(2098, 11, 30)))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Assert.StartsWith("1|0001|本社||40,000|", String.Join("|", Enumerable.Range(0, sh.ColumnCount).Select(Function(c) sh.Cells(0, c).Text.Trim)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub F10_WritesTheRankingAndBothChartsIntoTheBook()
         Using f As New SalesAnalysisForm()
             Assert.Empty(Search(f, New Date(2098, 11, 1), New Date(2098, 11, 30)))
