@@ -195,7 +195,9 @@ Partial Public Class FRM_D21_001
                 '参照コードが手入力される要素セルが対象
                 Case fldId.JUR
                     SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.JUR).Dan, m_SpdInfo.Fld(fldId.JUR).Retu, wSngVal, wSet)
-                    SpdInput_On_Jur(R, True)
+                    If wSet Then
+                        SpdInput_On_Jur(R, True)
+                    End If
                 Case fldId.SUR
                     SpdComm.SetCellValue_Decimal(spd1_Main, R + m_SpdInfo.Fld(fldId.SUR).Dan, m_SpdInfo.Fld(fldId.SUR).Retu, wSngVal, wSet)
                     If wSet Then
