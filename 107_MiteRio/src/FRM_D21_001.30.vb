@@ -129,10 +129,9 @@ Partial Public Class FRM_D21_001
             Dim st As StackFrame = (New StackTrace()).GetFrame(0)
             strErrMsg = exp.Message & vbCrLf & vbCrLf & st.GetMethod().ReflectedType.ToString & vbCrLf & st.GetMethod.Name
         Finally
-            ' Unlike the amount and tax calculations, an overflow here sets no message. The weight
-            ' becomes 0 without a prompt.
             If bolOverflow = True Then
                 decJur = 0
+                strErrMsg = "重量の自動計算でオーバーフローしました。" & vbCrLf & "数量、単位重量を再入力して下さい。"
             End If
             If strErrMsg <> "" Then
                 System.Windows.Forms.MessageBox.Show(strErrMsg, C_GAMEN_NAME, Windows.Forms.MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Warning)
