@@ -157,10 +157,10 @@ Partial Public Class FRM_D31_001
         Dim SirSur As Decimal = 0
         Dim SirJur As Decimal = 0
 
-        ' Actual stock of one lot: the ledger total from ST_KAZN_YMD to PI_KjnYmd plus the
-        ' matching on-screen lines. Unlike CalcGenZaiko, ST_KAZN_SUR is not added and no available
-        ' stock is set. Returns -150 for a blank warehouse or product code and -255 when any read
-        ' fails. PO_GenZaiko is initialized first, so a failed call leaves zeros apart from any
+        ' Actual stock of one lot: ST_KAZN_SUR plus the ledger total from ST_KAZN_YMD to PI_KjnYmd
+        ' plus the matching on-screen lines. Unlike CalcGenZaiko, no available stock is set.
+        ' Returns -150 for a blank warehouse or product code and -255 when any read fails.
+        ' PO_GenZaiko is initialized first, so a failed call leaves zeros apart from any
         ' min and max already copied.
         Try
             'エラーメッセージワーク初期化
@@ -226,10 +226,10 @@ Partial Public Class FRM_D31_001
             genr.JUR += SirJur
 
             '***【PO_原価在庫()編集】
-            PO_GenZaiko.JituSur = genr.SUR
-            ' The ledger total with the screen lines folded in. For example, ledger 80 plus 15 on
-            ' screen gives 95.
-            PO_GenZaiko.JituJur = genr.JUR
+            PO_GenZaiko.JituSur = mZaiko.ST_KAZN_SUR + genr.SUR
+            ' The opening balance plus the ledger total with the screen lines folded in. For
+            ' example, opening 100, ledger 80 and 15 on screen give 195.
+            PO_GenZaiko.JituJur = mZaiko.ST_KAZN_JUR + genr.JUR
 
             RtnCode = RTN_OK
 
