@@ -831,6 +831,8 @@ Public Class CLS_D06_Jyu
 
             PO_ErrMsg = ""
 
+            If IsDBNull(PI_dr("JMEI_SEQ")) Then Return 0
+
             stcBdWork.Initialize()
 
             stcBdWork.JMEI_SEQ = CType(PI_dr("JMEI_SEQ"), Integer)
