@@ -157,6 +157,7 @@ Public Module FK03JyuMei
                 ' Set before Close, so the flag is already true while the form closes.
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 m_SansyoForm = Nothing
             End If
         Catch ex As Exception
