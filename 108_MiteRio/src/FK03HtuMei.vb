@@ -141,6 +141,7 @@ ExitRtn:
             If m_SansyoForm Is Nothing = False Then
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 m_SansyoForm = Nothing
             End If
         Catch ex As Exception
