@@ -313,6 +313,7 @@ Public Module FK03Uri
                 ' Set before Close so it can be read while the form is closing.
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 ' Clearing the reference makes the next ShowSansyo build a fresh form with its
                 ' initial conditions.
                 m_SansyoForm = Nothing
