@@ -388,6 +388,7 @@ Public Module FK03Sir
                 ' initial conditions.
                 m_SansyoInfo.LetFormClose = True
                 m_SansyoForm.Close()
+                m_SansyoForm.Dispose()
                 m_SansyoForm = Nothing
             End If
         Catch ex As Exception
