@@ -86,6 +86,7 @@ Public Module FK03Prd
 				' The flag is set before Close, so it is already true while the form closes.
 				m_SansyoInfo.LetFormClose = True
 				m_SansyoForm.Close()
+				m_SansyoForm.Dispose()
 				m_SansyoForm = Nothing
 			End If
 		Catch ex As Exception
