@@ -208,6 +208,9 @@ Partial Public Class DetailEntryForm
         Dim w_msg As String = ""
 
         Try
+            'データエラーがある場合、抜ける
+            If ErrCheck(w_msg) < 0 Then : Exit Sub : End If
+
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
