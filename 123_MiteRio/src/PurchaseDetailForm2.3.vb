@@ -486,6 +486,10 @@ Partial Public Class PurchaseDetailForm2
         Dim WW_errMsg As String = ""
         Dim WW_Rtn As Integer
         Try
+            ' 入力チェック
+            WW_Rtn = ErrCheck(WW_errMsg)
+            If WW_Rtn < 0 Then Exit Sub
+
             ' The form is disabled while the condition set is saved, so the button cannot be
             ' clicked again. Finally always re-enables it.
             Me.Enabled = False
