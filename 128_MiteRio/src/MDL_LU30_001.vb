@@ -833,6 +833,7 @@ Module MDL_LU30_001
             w_sql.AppendLine("DELETE FROM WLU30_URIKAKE_2 WHERE TANID = '" & gstrTanmatu & "' AND KAISYA_CD = '" & gstrKaiCd & "'")
             w_rtn = gcnnMain.RunSql(w_sql.ToString, 0)
             If w_rtn < RTN_SUCCESS Then
+                PO_ErrMsg = "ワークテーブルのクリアに失敗しました"
                 Exit Function
             End If
 
