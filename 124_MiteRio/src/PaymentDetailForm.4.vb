@@ -616,7 +616,8 @@ THIS_PROC_EXIT:
             If frmExport.ShowDialog(Me) <> DialogResult.OK Then
                 Exit Sub
             End If
-            ' On OK the dialog is disposed here. On cancel it is still set, so Finally closes it.
+            ' On OK the dialog is disposed here. On cancel it is still set, so Finally closes and
+            ' disposes it.
             frmExport.Dispose()
             frmExport = Nothing
             SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.CanUse)
@@ -690,6 +691,7 @@ THIS_PROC_EXIT:
             Try
                 If frmExport IsNot Nothing Then
                     frmExport.Close()
+                    frmExport.Dispose()
                     frmExport = Nothing
                 End If
             Catch ex As Exception
@@ -750,14 +752,17 @@ THIS_PROC_EXIT:
             If PrintCommon(False, strErrMsg) < 0 Then Exit Sub
 
             Dim frmPreview As New FRM_COM01_Preview("支払明細表", gstrMyTmpDirNm & "\支払明細表", strPrinterName)
-            frmPreview.SetDocument(XlsxReport1.GetDocument("支払明細表"))
-            If chkPreview.Checked Then
-                frmPreview.ShowDialog(Me)
-            Else
-                frmPreview.PrintDirect()
-            End If
-            frmPreview.Dispose()
-            frmPreview = Nothing
+            Try
+                frmPreview.SetDocument(XlsxReport1.GetDocument("支払明細表"))
+                If chkPreview.Checked Then
+                    frmPreview.ShowDialog(Me)
+                Else
+                    frmPreview.PrintDirect()
+                End If
+            Finally
+                frmPreview.Dispose()
+                frmPreview = Nothing
+            End Try
 
         Catch ex As Exception
             Dim fr As System.Diagnostics.StackFrame = New System.Diagnostics.StackTrace().GetFrame(0)
