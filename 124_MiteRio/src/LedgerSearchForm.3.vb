@@ -214,6 +214,7 @@ Partial Public Class LedgerSearchForm
             ' Any layout change drops the saved column widths for the current condition.
             ClearIniWidth()
         End If
+        frmFindOutputItem.Dispose()
 
     End Sub
 
