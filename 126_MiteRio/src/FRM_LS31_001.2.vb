@@ -110,8 +110,8 @@ Partial Public Class FRM_LS31_001
 
             'スプレッド定義
             If SetSpdDefine() <> 0 Then
-                ' This returns with strMsg empty, so Finally shows no message and DialogResult
-                ' stays unchanged.
+                ' SetSpdDefine has already shown its own message, so the form is only marked Abort.
+                Me.DialogResult = DialogResult.Abort
                 Return
             End If
 
