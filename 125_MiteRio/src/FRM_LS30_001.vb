@@ -212,8 +212,9 @@ Public Class FRM_LS30_001
             spdMain.Dock = DockStyle.Fill
 
             ' On failure the rest of the setup is skipped. SetSpdDefine has already shown its own
-            ' message.
+            ' message, so the form is only marked Abort.
             If SetSpdDefine() <> 0 Then
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
 
