@@ -171,16 +171,18 @@ Partial Public Class FRM_LS31_001
 
 
             Dim w_frm = New FRM_COM01_Preview("仕入先元帳", gstrMyTmpDirNm & "\仕入先元帳", PrtSts)
-            w_frm.SetDocument(XlsxReport1.GetDocument("仕入先元帳"))
+            Try
+                w_frm.SetDocument(XlsxReport1.GetDocument("仕入先元帳"))
 
-            If chkPreview.Checked Then
-                w_frm.ShowDialog(Me)
-            Else
-                w_frm.PrintDirect()
-            End If
-
-            w_frm.Dispose()
-            w_frm = Nothing
+                If chkPreview.Checked Then
+                    w_frm.ShowDialog(Me)
+                Else
+                    w_frm.PrintDirect()
+                End If
+            Finally
+                w_frm.Dispose()
+                w_frm = Nothing
+            End Try
 
         Catch ex As Exception
             Const C_FUNC_NAME As String = "Button5_Click"
