@@ -1445,20 +1445,23 @@ Public Class FRM_LS30_001
 
             'プレビュー表示
             Dim vwPre = New FRM_COM01_Preview(C_XLS_SHEET_NM_NOR, FK01.gstrMyTmpDirNm & "\買掛残高一覧表", strDpName)
-            ' The document name must match the name passed to Report.Start in PrintData.
-            vwPre.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM_NOR))
+            Try
+                ' The document name must match the name passed to Report.Start in PrintData.
+                vwPre.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM_NOR))
 
-            If chkPreview.Checked Then
-                vwPre.ShowDialog(Me)
-            Else
-                ' Without preview, the report goes straight to the printer chosen above.
-                vwPre.PrintDirect()
+                If chkPreview.Checked Then
+                    vwPre.ShowDialog(Me)
+                Else
+                    ' Without preview, the report goes straight to the printer chosen above.
+                    vwPre.PrintDirect()
 
-            End If
-
-            ' The preview form is disposed after either path. It is not reused.
-            vwPre.Dispose()
-            vwPre = Nothing
+                End If
+            Finally
+                ' The preview form is disposed after either path, and when one throws. It is not
+                ' reused.
+                vwPre.Dispose()
+                vwPre = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As New StackTrace()
