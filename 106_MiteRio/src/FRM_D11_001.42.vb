@@ -347,6 +347,12 @@ Partial Public Class FRM_D11_001
 
     Private Sub bgwKousin_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwKousin.RunWorkerCompleted
 
+        If e.Error IsNot Nothing Then
+            If m_BgKousin.ErrMsg <> "" Then
+                m_BgKousin.ErrMsg &= vbCrLf & vbCrLf
+            End If
+            m_BgKousin.ErrMsg &= e.Error.Message
+        End If
         RaiseEvent_AfterBgwKousin()
 
     End Sub
