@@ -148,7 +148,7 @@ Module MDL_F01_KouseiHin
 
             ' The loop writes a group only when the next key starts, so the last group is written
             ' here. The error line reported is the last line of the file.
-            If Kousin(myStruct, PO_ErrMsg) <> 0 Then
+            If arrDatas.Count <> 0 AndAlso Kousin(myStruct, PO_ErrMsg) <> 0 Then
                 PO_ErrMsg = CStr(arrLines.Length - 1 + 1) & "行目" & vbCrLf & PO_ErrMsg
                 GoTo Catch_Ward
             End If
@@ -271,7 +271,7 @@ Catch_Ward:
                     If strItem.Substring(0, 1) = Chr(34) Then
                         strItem = strItem.Substring(1)
                     End If
-                    If strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
+                    If strItem <> "" AndAlso strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
                         strItem = strItem.Substring(0, strItem.Length - 1)
                     End If
                 End If
@@ -392,7 +392,7 @@ Catch_Ward:
                     If strItem.Substring(0, 1) = Chr(34) Then
                         strItem = strItem.Substring(1)
                     End If
-                    If strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
+                    If strItem <> "" AndAlso strItem.Substring(strItem.Length - 1, 1) = Chr(34) Then
                         strItem = strItem.Substring(0, strItem.Length - 1)
                     End If
                 End If

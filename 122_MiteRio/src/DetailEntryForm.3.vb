@@ -208,6 +208,9 @@ Partial Public Class DetailEntryForm
         Dim w_msg As String = ""
 
         Try
+            'データエラーがある場合、抜ける
+            If ErrCheck(w_msg) < 0 Then : Exit Sub : End If
+
             Me.Enabled = False
             Me.Cursor = Cursors.WaitCursor
 
@@ -607,6 +610,7 @@ PROC_EXIT:
             w_spdSheet.Columns(w_spdSheet.ActiveColumnIndex).Width = w_spdSheet.Columns(w_spdSheet.ActiveColumnIndex).GetPreferredWidth
             Call ClearIniWidth()
         End If
+        wFrm.Dispose()
     End Sub
 
     Private Sub btnMoveLeft_Click(sender As Object, e As EventArgs) Handles btnMoveLeft.Click

@@ -283,8 +283,8 @@ PROC_EXIT:
                 Exit Sub
             End If
 
-            ' On Cancel the dialog is not disposed here; Finally closes it and restores the F9
-            ' button.
+            ' On Cancel the dialog is not disposed here; Finally closes and disposes it and
+            ' restores the F9 button.
             frm001.Dispose()
             frm001 = Nothing
 
@@ -375,6 +375,7 @@ PROC_EXIT:
             Try
                 If frm001 IsNot Nothing Then
                     frm001.Close()
+                    frm001.Dispose()
                     frm001 = Nothing
                 End If
             Catch ex As Exception
@@ -448,19 +449,21 @@ PROC_EXIT:
                                           FK01.gstrMyTmpDirNm & "\" & "発注明細表", _
                                           strDefaultPrinter)
 
-            ' The document name must match the name given to Report.Start in PrintDataHyo.
-            frmPrvw.SetDocument(XlsxReport1.GetDocument("発注明細表"))
+            Try
+                ' The document name must match the name given to Report.Start in PrintDataHyo.
+                frmPrvw.SetDocument(XlsxReport1.GetDocument("発注明細表"))
 
-            If chkPreview.Checked = True Then
-                '画面に表示を行う
-                frmPrvw.ShowDialog(Me)
-            Else
-                '直接印刷
-                frmPrvw.PrintDirect()
-            End If
-
-            frmPrvw.Dispose()
-            frmPrvw = Nothing
+                If chkPreview.Checked = True Then
+                    '画面に表示を行う
+                    frmPrvw.ShowDialog(Me)
+                Else
+                    '直接印刷
+                    frmPrvw.PrintDirect()
+                End If
+            Finally
+                frmPrvw.Dispose()
+                frmPrvw = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
