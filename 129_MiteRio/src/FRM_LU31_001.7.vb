@@ -208,11 +208,11 @@ Partial Public Class FRM_LU31_001
                                     If CInt(PI_row("MUKE_FUGO")) = 1 Then
                                         ' For example, MaeStartZan 5,000, MaeZeikomi 0, MaeNykKin
                                         ' 2,000, cZZKesika_G 0 and NYK_KIN 1,000 give 8,000 with
-                                        ' sign 1. With sign -1 the result is 5,000 - 2,000 - 1,000
-                                        ' = 2,000.
+                                        ' sign 1. MaeNykKin already carries each earlier line's sign, so
+                                        ' with sign -1 the result is 5,000 + 2,000 - 1,000 = 6,000.
                                         .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin + cZZKesika_G + CDec(PI_row("NYK_KIN"))
                                     ElseIf CInt(PI_row("MUKE_FUGO")) = -1 Then
-                                        .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
+                                        .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
                                     Else
                                         '残高の符号が無い場合、金額はそのままの値
                                         .Cells(i_pos, 11).Value = m_denKei.MaeStartZan
@@ -224,7 +224,7 @@ Partial Public Class FRM_LU31_001
                                     If CInt(PI_row("MUKE_FUGO")) = 1 Then
                                         .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin + cZZKesika_G + CDec(PI_row("NYK_KIN"))
                                     ElseIf CInt(PI_row("MUKE_FUGO")) = -1 Then
-                                        .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
+                                        .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
                                     Else
                                         '残高の符号が無い場合、金額はそのままの値
                                         .Cells(i_pos, 11).Value = m_denKei.MaeStartZan
@@ -234,7 +234,7 @@ Partial Public Class FRM_LU31_001
                                     If CInt(PI_row("MUKE_FUGO")) = 1 Then
                                         .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin + cZZKesika_G + CDec(PI_row("NYK_KIN"))
                                     ElseIf CInt(PI_row("MUKE_FUGO")) = -1 Then
-                                        .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
+                                        .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
                                     Else
                                         '残高の符号が無い場合、金額はそのままの値
                                         .Cells(i_pos, 11).Value = m_denKei.MaeStartZan
@@ -245,7 +245,7 @@ Partial Public Class FRM_LU31_001
                                 If CInt(PI_row("MUKE_FUGO")) = 1 Then
                                     .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin + cZZKesika_G + CDec(PI_row("NYK_KIN"))
                                 ElseIf CInt(PI_row("MUKE_FUGO")) = -1 Then
-                                    .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
+                                    .Cells(i_pos, 11).Value = m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin - cZZKesika_G - CDec(PI_row("NYK_KIN"))
                                 Else
                                     '残高の符号が無い場合、金額はそのままの値
                                     .Cells(i_pos, 11).Value = m_denKei.MaeStartZan

@@ -219,7 +219,7 @@ Partial Public Class FRM_LU31_001
                                     (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) + sngMaeZanWidth + CType(PI_row("NYK_KIN"), Decimal)
                                 ElseIf CType(PI_row("MUKE_FUGO"), Integer) = -1 Then
                                     rpt.Cell("**残高_前受", 0, lngROWCNT).Value = _
-                                    (m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
+                                    (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
                                 Else
                                     rpt.Cell("**残高_前受", 0, lngROWCNT).Value = m_denKei.MaeStartZan
                                 End If
@@ -233,7 +233,7 @@ Partial Public Class FRM_LU31_001
                                     (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) + sngMaeZanWidth + CType(PI_row("NYK_KIN"), Decimal)
                                 ElseIf CType(PI_row("MUKE_FUGO"), Integer) = -1 Then
                                     rpt.Cell("**残高_前受", 0, lngROWCNT).Value = _
-                                    (m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
+                                    (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
                                 Else
                                     rpt.Cell("**残高_前受", 0, lngROWCNT).Value = m_denKei.MaeStartZan
                                 End If
@@ -245,7 +245,7 @@ Partial Public Class FRM_LU31_001
                                     (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) + sngMaeZanWidth + CType(PI_row("NYK_KIN"), Decimal)
                                 ElseIf CType(PI_row("MUKE_FUGO"), Integer) = -1 Then
                                     rpt.Cell("**残高_前受", 0, lngROWCNT).Value = _
-                                    (m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
+                                    (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
                                 Else
                                     rpt.Cell("**残高_前受", 0, lngROWCNT).Value = m_denKei.MaeStartZan
                                 End If
@@ -256,7 +256,7 @@ Partial Public Class FRM_LU31_001
                                 (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) + sngMaeZanWidth + CType(PI_row("NYK_KIN"), Decimal)
                             ElseIf CType(PI_row("MUKE_FUGO"), Integer) = -1 Then
                                 rpt.Cell("**残高_前受", 0, lngROWCNT).Value = _
-                                (m_denKei.MaeStartZan + m_denKei.MaeZeikomi - m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
+                                (m_denKei.MaeStartZan + m_denKei.MaeZeikomi + m_denKei.MaeNykKin) - sngMaeZanWidth - CType(PI_row("NYK_KIN"), Decimal)
                             Else
                                 rpt.Cell("**残高_前受", 0, lngROWCNT).Value = m_denKei.MaeStartZan
                             End If
