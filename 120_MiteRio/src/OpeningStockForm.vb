@@ -1224,10 +1224,10 @@ Public Class OpeningStockForm
             ' The filter values are put into MDL_F02_Main.m_Joken, which is reset just before,
             ' ahead of the ReadZaikoData call.
             Me.Invoke(New MethodInvoker(Sub()
-            MDL_F02_Main.m_Joken.SoukoCd = txtSoukoCd.Text
-            MDL_F02_Main.m_Joken.HinCd = txtHinCd.Text
-            MDL_F02_Main.m_Joken.OnlyDataAri = chkOnlyDataAri.Checked
-                                        End Sub))
+                MDL_F02_Main.m_Joken.SoukoCd = txtSoukoCd.Text
+                MDL_F02_Main.m_Joken.HinCd = txtHinCd.Text
+                MDL_F02_Main.m_Joken.OnlyDataAri = chkOnlyDataAri.Checked
+            End Sub))
 
             ' A new DataSet is made for each load, and RunWorkerCompleted reads only Tables(0).
             m_ds = New DataSet
@@ -1605,28 +1605,28 @@ Public Class OpeningStockForm
             dt.Columns.Add("ZEIOFF", GetType(Decimal))
 
             Me.Invoke(New MethodInvoker(Sub()
-            With spdMaster.ActiveSheet
-                For rowCnt = 0 To .RowCount - 1
-                    '変更になったものだけ処理
-                    If CInt(.Cells(rowCnt, enmCol.HenkoFlg).Value) = 1 Then
+                With spdMaster.ActiveSheet
+                    For rowCnt = 0 To .RowCount - 1
+                        '変更になったものだけ処理
+                        If CInt(.Cells(rowCnt, enmCol.HenkoFlg).Value) = 1 Then
 
-                        Dim dr As DataRow = (dt.NewRow)
+                            Dim dr As DataRow = (dt.NewRow)
 
-                        ' txtSoukoCd is read-only in Kakutei, so this is the warehouse the list
-                        ' was loaded for.
-                        dr("SOUKO_CD") = txtSoukoCd.Text
-                        dr("HIN_CD") = .Cells(rowCnt, enmCol.HinCd).Text
+                            ' txtSoukoCd is read-only in Kakutei, so this is the warehouse the list
+                            ' was loaded for.
+                            dr("SOUKO_CD") = txtSoukoCd.Text
+                            dr("HIN_CD") = .Cells(rowCnt, enmCol.HinCd).Text
 
-                        ' Values are taken from the grid cells, not from m_ds.
-                        dr("SUR") = CDec(.Cells(rowCnt, enmCol.StKaznSur).Value)
-                        dr("JUR") = CDec(.Cells(rowCnt, enmCol.StKaznJur).Value)
-                        dr("ZEIOFF") = CDec(.Cells(rowCnt, enmCol.StKaznKinNuki).Value)
+                            ' Values are taken from the grid cells, not from m_ds.
+                            dr("SUR") = CDec(.Cells(rowCnt, enmCol.StKaznSur).Value)
+                            dr("JUR") = CDec(.Cells(rowCnt, enmCol.StKaznJur).Value)
+                            dr("ZEIOFF") = CDec(.Cells(rowCnt, enmCol.StKaznKinNuki).Value)
 
-                        dt.Rows.Add(dr)
-                    End If
-                Next rowCnt
-            End With
-                                        End Sub))
+                            dt.Rows.Add(dr)
+                        End If
+                    Next rowCnt
+                End With
+            End Sub))
 
             If StockDataAccess.Write_R31_SOUKO_HIN(dt, errMsg) < 0 Then Exit Try
 

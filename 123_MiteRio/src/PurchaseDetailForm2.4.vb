@@ -655,30 +655,30 @@ Partial Public Class PurchaseDetailForm2
     Private Sub btnSelectOutput_Click(sender As System.Object, e As System.EventArgs) Handles btnSelectOutput.Click
 
         Using frm As New FRM_LS03_003
-        Dim dr As DialogResult = frm.ShowDialog()
+            Dim dr As DialogResult = frm.ShowDialog()
 
-        If dr <> Windows.Forms.DialogResult.OK Then
-            Exit Sub
-        End If
-
-        '変換してテキストボックスに値を表示
-        With spdOutputItem.ActiveSheet
-            ' The Tag holds the item ID, and the cell text shows only its display name. An empty
-            ' ID clears the text so the column reads as unassigned.
-            .ActiveCell.Tag = frm.m_koumokuID
-            If frm.m_koumokuID <> "" Then
-                .ActiveCell.Text = frm.m_koumokuNm
-            Else
-                .ActiveCell.Text = ""
+            If dr <> Windows.Forms.DialogResult.OK Then
+                Exit Sub
             End If
 
-            ' 列幅の自動調整
-            .Columns(.ActiveColumnIndex).Width = .Columns(.ActiveColumnIndex).GetPreferredWidth()
+            '変換してテキストボックスに値を表示
+            With spdOutputItem.ActiveSheet
+                ' The Tag holds the item ID, and the cell text shows only its display name. An empty
+                ' ID clears the text so the column reads as unassigned.
+                .ActiveCell.Tag = frm.m_koumokuID
+                If frm.m_koumokuID <> "" Then
+                    .ActiveCell.Text = frm.m_koumokuNm
+                Else
+                    .ActiveCell.Text = ""
+                End If
 
-            ' レイアウト保存ファイル(ini)の削除
-            ClearIniWidth()
+                ' 列幅の自動調整
+                .Columns(.ActiveColumnIndex).Width = .Columns(.ActiveColumnIndex).GetPreferredWidth()
 
-        End With
+                ' レイアウト保存ファイル(ini)の削除
+                ClearIniWidth()
+
+            End With
         End Using
 
     End Sub

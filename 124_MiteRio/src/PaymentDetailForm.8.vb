@@ -409,99 +409,99 @@ Partial Public Class PaymentDetailForm
 
             Using ep As OfficeOpenXml.ExcelPackage = New OfficeOpenXml.ExcelPackage(Fi)
 
-            Dim s As OfficeOpenXml.ExcelWorksheet = ep.Workbook.Worksheets.Add(SHEETNM)
+                Dim s As OfficeOpenXml.ExcelWorksheet = ep.Workbook.Worksheets.Add(SHEETNM)
 
-            ' Row 1 holds the headers and data starts at row 2.
-            y = 1
+                ' Row 1 holds the headers and data starts at row 2.
+                y = 1
 
-            ' Column formats are set per whole column while the headers are written, so they also
-            ' apply to every data row.
-            For intFldCnt = 0 To UBound(gusrFK12_ColSelect)
-
-                s.Cells(y, intFldCnt + 1).Value = gusrFK12_ColSelect(intFldCnt).JpnColNm
-
-                Select Case gusrFK12_ColSelect(intFldCnt).XlsDataType
-                    Case FK12.enmExpExcelFormat.xlGeneral
-                        ''書式("#,##0.000") 2016.03.24
-                        If gusrFK12_ColSelect(intFldCnt).SyosuKeta = 0 Then
-                            s.Column(intFldCnt + 1).Style.Numberformat.Format = "#,##0"
-                        Else
-                            ' The decimal places follow SyosuKeta: with SyosuKeta 2 the format is
-                            ' "#,##0.00".
-                            s.Column(intFldCnt + 1).Style.Numberformat.Format = "#,##0." & New String("0"c, gusrFK12_ColSelect(intFldCnt).SyosuKeta)
-                        End If
-
-                    Case Else
-                        ' Every non-numeric column is formatted as text, so codes keep their
-                        ' leading zeros.
-                        s.Column(intFldCnt + 1).Style.Numberformat.Format = "@"
-                End Select
-            Next
-
-            y += 1
-
-            For x As Integer = 0 To PI_ds.Tables(0).Rows.Count - 1
-
-                Dim r As DataRow = PI_ds.Tables(0).Rows(x)
+                ' Column formats are set per whole column while the headers are written, so they also
+                ' apply to every data row.
                 For intFldCnt = 0 To UBound(gusrFK12_ColSelect)
 
-                    ' Data column n of the result set matches selected column n - 2. The query
-                    ' must place two leading columns ahead of the selected ones, in the same
-                    ' order.
-                    lngColumnNo = intFldCnt + 2
+                    s.Cells(y, intFldCnt + 1).Value = gusrFK12_ColSelect(intFldCnt).JpnColNm
 
-                    ' The numeric path is taken only when FormatStr is set. An xlGeneral column
-                    ' without it is written as a string.
-                    If gusrFK12_ColSelect(intFldCnt).XlsDataType = FK12.enmExpExcelFormat.xlGeneral And gusrFK12_ColSelect(intFldCnt).FormatStr <> "" Then
-                        If Not r.IsNull(lngColumnNo) Then
-                            s.Cells(y, intFldCnt + 1).Value = r.Item(lngColumnNo)
-                        Else
-                            ' A missing amount is written as 0, so sums in the pivot stay numeric.
-                            s.Cells(y, intFldCnt + 1).Value = 0
-                        End If
+                    Select Case gusrFK12_ColSelect(intFldCnt).XlsDataType
+                        Case FK12.enmExpExcelFormat.xlGeneral
+                            ''書式("#,##0.000") 2016.03.24
+                            If gusrFK12_ColSelect(intFldCnt).SyosuKeta = 0 Then
+                                s.Column(intFldCnt + 1).Style.Numberformat.Format = "#,##0"
+                            Else
+                                ' The decimal places follow SyosuKeta: with SyosuKeta 2 the format is
+                                ' "#,##0.00".
+                                s.Column(intFldCnt + 1).Style.Numberformat.Format = "#,##0." & New String("0"c, gusrFK12_ColSelect(intFldCnt).SyosuKeta)
+                            End If
 
-                    Else
-
-                        If Not r.IsNull(lngColumnNo) Then
-                            ' NULL values in this branch leave the cell empty. Line breaks become
-                            ' spaces so that each value stays on one line in its cell.
-                            Dim wStr As String = Replace(CType(r.Item(lngColumnNo), String), vbNewLine, " ")
-                            Select Case gusrFK12_ColSelect(intFldCnt).XlsDataType
-                                Case FK12.enmExpExcelFormat.xlYmd, FK12.enmExpExcelFormat.xlYm
-                                    s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(wStr)
-
-                                    ''99対応
-                                Case FK12.enmExpExcelFormat.xl99ToDD
-                                    ' The value goes through Com06_99toDD before the usual date
-                                    ' formatting.
-                                    s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(wStr))
-
-                                Case Else
-                                    s.Cells(y, intFldCnt + 1).Value = wStr
-                            End Select
-                        End If
-                    End If
+                        Case Else
+                            ' Every non-numeric column is formatted as text, so codes keep their
+                            ' leading zeros.
+                            s.Column(intFldCnt + 1).Style.Numberformat.Format = "@"
+                    End Select
                 Next
 
                 y += 1
 
-                ' プログレスバーカウントアップ
-                m_frmSyori.CountUp(1)
+                For x As Integer = 0 To PI_ds.Tables(0).Rows.Count - 1
 
-                ' Lets the progress form handle its cancel button between rows.
-                Application.DoEvents()
+                    Dim r As DataRow = PI_ds.Tables(0).Rows(x)
+                    For intFldCnt = 0 To UBound(gusrFK12_ColSelect)
 
-                ' プログレスバーキャンセルチェック
-                If m_frmSyori.CancelClicked Then
-                    PO_ErrMsg = "処理を中止しました。"
-                    ' Leaving the Try skips Save and COM08_OpenFile, so nothing is written or
-                    ' opened and nRtn stays -255.
-                    Exit Try
-                End If
-            Next
+                        ' Data column n of the result set matches selected column n - 2. The query
+                        ' must place two leading columns ahead of the selected ones, in the same
+                        ' order.
+                        lngColumnNo = intFldCnt + 2
 
-            s.Cells.AutoFitColumns()
-            ep.Save()
+                        ' The numeric path is taken only when FormatStr is set. An xlGeneral column
+                        ' without it is written as a string.
+                        If gusrFK12_ColSelect(intFldCnt).XlsDataType = FK12.enmExpExcelFormat.xlGeneral And gusrFK12_ColSelect(intFldCnt).FormatStr <> "" Then
+                            If Not r.IsNull(lngColumnNo) Then
+                                s.Cells(y, intFldCnt + 1).Value = r.Item(lngColumnNo)
+                            Else
+                                ' A missing amount is written as 0, so sums in the pivot stay numeric.
+                                s.Cells(y, intFldCnt + 1).Value = 0
+                            End If
+
+                        Else
+
+                            If Not r.IsNull(lngColumnNo) Then
+                                ' NULL values in this branch leave the cell empty. Line breaks become
+                                ' spaces so that each value stays on one line in its cell.
+                                Dim wStr As String = Replace(CType(r.Item(lngColumnNo), String), vbNewLine, " ")
+                                Select Case gusrFK12_ColSelect(intFldCnt).XlsDataType
+                                    Case FK12.enmExpExcelFormat.xlYmd, FK12.enmExpExcelFormat.xlYm
+                                        s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(wStr)
+
+                                        ''99対応
+                                    Case FK12.enmExpExcelFormat.xl99ToDD
+                                        ' The value goes through Com06_99toDD before the usual date
+                                        ' formatting.
+                                        s.Cells(y, intFldCnt + 1).Value = Com06.Com06_DayFmt(Com06.Com06_99toDD(wStr))
+
+                                    Case Else
+                                        s.Cells(y, intFldCnt + 1).Value = wStr
+                                End Select
+                            End If
+                        End If
+                    Next
+
+                    y += 1
+
+                    ' プログレスバーカウントアップ
+                    m_frmSyori.CountUp(1)
+
+                    ' Lets the progress form handle its cancel button between rows.
+                    Application.DoEvents()
+
+                    ' プログレスバーキャンセルチェック
+                    If m_frmSyori.CancelClicked Then
+                        PO_ErrMsg = "処理を中止しました。"
+                        ' Leaving the Try skips Save and COM08_OpenFile, so nothing is written or
+                        ' opened and nRtn stays -255.
+                        Exit Try
+                    End If
+                Next
+
+                s.Cells.AutoFitColumns()
+                ep.Save()
             End Using
             ' Opens the saved file with the program Windows associates with it.
             COM08_OpenFile(PI_FileNm)
