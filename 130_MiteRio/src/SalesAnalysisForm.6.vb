@@ -231,6 +231,7 @@ Partial Public Class SalesAnalysisForm
 
         MakeExcelDirect_Juni = -255
         Const intSTART_ROW As Integer = 8
+        Dim mep As OfficeOpenXml.ExcelPackage = Nothing
 
         Try
             Dim strSyuZen As String
@@ -251,7 +252,7 @@ Partial Public Class SalesAnalysisForm
 
             ' Excelテンプレートシートを開く
             Dim mf As New FileInfo(gstrXlsDirNm & "\" & m_ExcelTemplateNm)
-            Dim mep As New OfficeOpenXml.ExcelPackage(mf)
+            mep = New OfficeOpenXml.ExcelPackage(mf)
             Dim iSheetCnt As Integer = 1
             ' Deleting a sheet shifts later sheets down into the same position, so the index
             ' advances only when a sheet is kept. Only the LU41_JUNI_FMT sheet survives. If the
@@ -435,6 +436,14 @@ Partial Public Class SalesAnalysisForm
                 If Not (m_frmSyori Is Nothing) Then
                     m_frmSyori.Close()
                     m_frmSyori = Nothing
+                End If
+            Catch ex As Exception
+                '処理なし
+            End Try
+            Try
+                If Not (mep Is Nothing) Then
+                    mep.Dispose()
+                    mep = Nothing
                 End If
             Catch ex As Exception
                 '処理なし
