@@ -129,6 +129,8 @@ Partial Public Class SalesAnalysisForm
         ' Stays -255 unless every table is written, saved and opened.
         MakeExcelDirect_Suii = -255
 
+        Dim Epkg As ExcelPackage = Nothing
+
         Try
 
             PO_ErrMsg = ""
@@ -154,7 +156,7 @@ Partial Public Class SalesAnalysisForm
             Dim template As New System.IO.FileInfo(gstrXlsDirNm + "\" + m_ExcelTemplateNm)
 
             'エクセルシート¨LU41_SUII_FMT¨だけ残して削除
-            Dim Epkg = New ExcelPackage(template)
+            Epkg = New ExcelPackage(template)
 
             Dim boxIndex As Integer = 1
             ' Deleting a sheet shifts the later sheets down one index, so the index only advances
@@ -448,6 +450,9 @@ Partial Public Class SalesAnalysisForm
                 End If
             Catch ex As Exception
             End Try
+            If Epkg IsNot Nothing Then
+                Epkg.Dispose()
+            End If
         End Try
 
 CheckRet:
