@@ -166,7 +166,9 @@ Module SuiiReportBuilder
                 Next i_RowIdx
 
                 ' Drops the combined table. The group tables now start at index 0 in BNR_CD order.
-                PO_ds.Tables.RemoveAt(0)
+                If PO_ds.Tables.Count > 1 Then
+                    PO_ds.Tables.RemoveAt(0)
+                End If
 
             End If
 
@@ -804,7 +806,7 @@ ExitX:
                             sbSqlSelect.Append(" IsNull(BNR.TOKSK_BNR_NM, '　') AS BNR_NM, ")
                         Case SuiiSortType.TokTan
                             sbSqlSelect.Append(" M.EIG_TNT_CD AS BNR_CD, ")
-                            sbSqlSelect.Append(" BNR.TAN_RM AS BNR_NM, ")
+                            sbSqlSelect.Append(" IsNull(BNR.TAN_RM, '　') AS BNR_NM, ")
                         ' With any other sort type every row gets the same BNR_CD, so the split
                         ' yields a single table.
                         Case Else
@@ -939,7 +941,7 @@ ExitX:
                             sbSqlSelect.Append(" IsNull(BNR.TOKSK_BNR_NM, '　') AS BNR_NM, ")
                         Case SuiiSortType.TokTan
                             sbSqlSelect.Append(" M.EIG_TNT_CD AS BNR_CD, ")
-                            sbSqlSelect.Append(" BNR.TAN_RM AS BNR_NM, ")
+                            sbSqlSelect.Append(" IsNull(BNR.TAN_RM, '　') AS BNR_NM, ")
                         Case Else
                             sbSqlSelect.Append(" '' AS BNR_CD, ")
                             sbSqlSelect.Append(" '' AS BNR_NM, ")
