@@ -276,6 +276,7 @@ Partial Public Class BannerProductSearchForm
                 MessageBox.Show(w_ErrMsg, "合計集計表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 ' The caller sees Abort when loading the conditions failed.
                 Me.DialogResult = DialogResult.Abort
+                AddHandler Me.Shown, Sub(s As Object, ev As EventArgs) Me.DialogResult = DialogResult.Abort
             End If
         End Try
     End Sub
