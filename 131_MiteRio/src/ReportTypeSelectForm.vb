@@ -136,6 +136,9 @@ Public Class ReportTypeSelectForm
 
     End Sub
     Private Sub spd1_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles ReportSpread.CellDoubleClick
+        If e.ColumnHeader OrElse Not btnOk.Enabled Then
+            Exit Sub
+        End If
         btnOk_Click(Nothing, Nothing)
     End Sub
 End Class
