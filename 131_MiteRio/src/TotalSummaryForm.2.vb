@@ -311,7 +311,7 @@ Partial Public Class TotalSummaryForm
                         End If
                 End Select
 
-                If Me.ActiveControl Is Me.AggregateCombo1 Then
+                If Me.ActiveControl Is Me.AggregateCombo1 AndAlso AggregateCombo1.Items.Item(0).Visible Then
                     AggregateCombo1.SelectedIndex = 0
                 End If
         End Select
