@@ -606,7 +606,7 @@ Exit_Function:
             ' even when the dialog is cancelled.
             FK01.FK01_WriteOpeLog("エクセル", "伝票日付: " & Me.txtDenYmdFr.Text & " ～ " & Me.txtDenYmdTo.Text & ", 事業所コード: " & Me.BusinessUnitCombo.Text)
 
-            Dim dlgFile As New SaveFileDialog
+            Using dlgFile As New SaveFileDialog
 
             'ファイル名
             dlgFile.FileName = txtJokenNm.Text
@@ -635,6 +635,7 @@ Exit_Function:
             End If
 
             m_joken.FilePath = dlgFile.FileName
+            End Using
 
             '既存ファイルを削除 (ファイルロック等を避けるため)
             Try
