@@ -265,7 +265,6 @@ Partial Public Class TotalSummaryForm
             ' Disabling the form blocks a second click during the save. Finally re-enables it on
             ' every path, including Exit Try.
             Me.Enabled = False : Me.Cursor = Cursors.WaitCursor
-            FK01_WriteOpeLog("削除", "帳票種類名: " & txtJokenNm.Text)
 
             If sender Is btnJokenAdd Then
                 '既存チェック
@@ -331,6 +330,7 @@ Partial Public Class TotalSummaryForm
             End If
 
             Me.Enabled = False : Me.Cursor = Cursors.WaitCursor
+            FK01_WriteOpeLog("削除", "帳票種類名: " & txtJokenNm.Text)
 
             If SaveJoken_ToDB(m_jokenNo, True, dbErrmsg) < 0 Then Exit Try
 
@@ -417,6 +417,7 @@ Partial Public Class TotalSummaryForm
                 .OutputItemKeta.Clear()
                 .ArariRituNm = ""
                 .AvgTnkNm = ""
+                .ZanAri = False
                 For i As Integer = 0 To lstSelectItem.Items.Count - 1
                     .OutputItem.Add(lstSelectItem.Items(i).ToString.Trim)
 
@@ -494,7 +495,7 @@ Partial Public Class TotalSummaryForm
             ' While this flag is set the ItemCheck handler exits at once. This loop therefore adds
             ' the list items and shows the sort entries itself, and Finally clears the flag.
             m_Syorityu = True
-            btnJokenUpd.Enabled = True
+            btnJokenUpd.Enabled = (m_jokenNo <> 0)
 
             For i As Integer = 0 To lstOutputItem.Items.Count - 1
                 If lstOutputItem.GetItemChecked(i) = False Then '選択でないのが
