@@ -706,7 +706,7 @@ Partial Public Class TotalSummaryForm
         Dim strErrMsg As String = ""
 
         Try
-            Dim folderDlg As New FolderBrowserDialog
+            Using folderDlg As New FolderBrowserDialog
             ' The trimmed text is written back, so the blank test below and the dialog start path
             ' both use it.
             Me.DirectoryNameText.Text = Me.DirectoryNameText.Text.Trim
@@ -729,6 +729,7 @@ Partial Public Class TotalSummaryForm
                 Me.DirectoryNameText.Text = folderDlg.SelectedPath
                 Me.DirectoryNameText.Focus()
             End If
+            End Using
 
         Catch ex As Exception
             Dim objStackTrace As New System.Diagnostics.StackTrace()
