@@ -364,6 +364,7 @@ Public Class DailyTransactionForm
 
             '表示クリア
             ResultSpread.Visible = False
+            SubChangeMode(MyMode.Init)
 
             '入力チェック
             If FncErrCheck() < 0 Then Return
@@ -1253,10 +1254,12 @@ Public Class DailyTransactionForm
             'Excelファイル出力
             Dim vbView As New FRM_COM01_Preview(C_GAMEN_NAME, strSaveFileNm, "")
 
-            vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            vbView.ExcelOutDirect()
-
-            vbView.Dispose()
+            Try
+                vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                vbView.ExcelOutDirect()
+            Finally
+                vbView.Dispose()
+            End Try
 
             ' Opens the saved workbook with the program registered for .xlsx files.
             COM08_OpenFile(strSaveFileNm)
