@@ -122,12 +122,12 @@ Partial Public Class CreditControlTableForm
             Call FK01.FK01_FncToTopGamen(MyBase.Handle, "")
 
             '(2)印刷プレビューを表示する
-            Dim frmPreview As New FRM_COM01_Preview("与信管理表", strXlsOutFullPath, "")
-            ' The preview writes the workbook to strXlsOutFullPath. The macro below and
-            ' Process.Start act on that same file.
-            frmPreview.SetDocument(XlsxReport1.GetDocument("与信管理表"))               '実帳票の実行
-            frmPreview.ExcelOutDirect()
-            frmPreview.Dispose()
+            Using frmPreview As New FRM_COM01_Preview("与信管理表", strXlsOutFullPath, "")
+                ' The preview writes the workbook to strXlsOutFullPath. The macro below and
+                ' Process.Start act on that same file.
+                frmPreview.SetDocument(XlsxReport1.GetDocument("与信管理表"))               '実帳票の実行
+                frmPreview.ExcelOutDirect()
+            End Using
 
             '(4)Excel出力：画面をフロント化
             Call FK01.FK01_FncToTopGamen(MyBase.Handle, "")
@@ -140,6 +140,7 @@ Partial Public Class CreditControlTableForm
             ' ends here without opening the file, and Finally closes this second progress form.
             If Com08.COM08_RunMacro2(FK01.gstrXlsDirNm, C_XLS_CONVERT_FILENM, C_XLS_CONVERT_MACRONM, strXlsOutFullPath, strMsg _
                     , New String() {strXlsOutFullPath, CStr(LU52_Const.CINT_PAGE_ROW), CStr(LU52_Const.CINT_PAGE_START_ROW)}) <> 0 Then
+                MessageBox.Show(strMsg, LU52_Const.CSTR_MSGBOX_TITLE, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
             writeForm.CountUp(0)
