@@ -212,6 +212,7 @@ Partial Public Class CreditControlTableForm
         Catch ex As Exception
             Dim st As New StackTrace
             MDL_LU52_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Error, st.GetFrame(1))
+            Return False
 
         End Try
 
@@ -491,6 +492,7 @@ Partial Public Class CreditControlTableForm
 
         Catch ex As Exception
             Dim st As New StackTrace
+            PO_ErrMsg = LU52_Const.ERROR_WLU_CLEAR
             MDL_LU52_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st.GetFrame(1))
             Exit Function
 
@@ -666,6 +668,7 @@ Partial Public Class CreditControlTableForm
 
         Catch ex As Exception
             Dim st As New StackTrace
+            PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_TOKSK
             MDL_LU52_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st.GetFrame(1))
             Exit Function
 
