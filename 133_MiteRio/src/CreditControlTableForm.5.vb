@@ -148,6 +148,7 @@ Partial Public Class CreditControlTableForm
             End If
 
             strSQL.Length = 0
+            rtn = 0
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
@@ -258,6 +259,7 @@ Partial Public Class CreditControlTableForm
             End If
 
             strSQL.Length = 0
+            rtn = 0
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
