@@ -89,7 +89,13 @@ Public Class DateConversionForm
             ds = New DataSet
             ' The old DataSet, with any "Check" and "UpDate" tables, is dropped here.
             ' GetKijituData fills Tables(0), which the save code reads by index.
-            Call GetKijituData(ds, strErrMsg)
+            If GetKijituData(ds, strErrMsg) < 0 Then
+                If strErrMsg <> "" Then
+                    MessageBox.Show(strErrMsg, "与信管理表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                End If
+                Call SubChangeMode(MyMode.InitErr)
+                Exit Sub
+            End If
 
             '変換後期日クリア
             spdKijitu.ActiveSheet.RowCount = 0
@@ -221,7 +227,7 @@ Public Class DateConversionForm
                 .Cells(intRow, enmCol.KijituMae, intRow, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
 
                 'すべてのセルの状態を設定
-                Call SpdComm.SetCellState(spdKijitu.ActiveSheet, 0, enmCol.KijituMae, .RowCount - 1, .ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)       '編集可
+                Call SpdComm.SetCellState(spdKijitu.ActiveSheet, intRow, enmCol.KijituMae, .RowCount - 1, .ColumnCount - 1, SpdComm.genmCellState.Editable_NoSkip)       '編集可
 
                 ' "2" marks the row as new. The save loops skip the last row, so the flag only
                 ' matters once the row has been edited and a further blank row added below it.
@@ -482,7 +488,13 @@ Public Class DateConversionForm
             ' loaded rows still at the top of the grid, unless the table changed in the meantime.
             Call ds.Dispose()
             ds = New DataSet
-            Call GetKijituData(ds, strErrMsg)
+            strErrMsg = ""
+            If GetKijituData(ds, strErrMsg) < 0 Then
+                If strErrMsg <> "" Then
+                    MessageBox.Show(strErrMsg, "与信管理表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                End If
+                Call SubChangeMode(MyMode.InitErr)
+            End If
 
             ' An Exit Sub inside the Try still reaches this point, so the form is re-enabled on
             ' every path.
@@ -751,7 +763,7 @@ Exit_Chk_Block:
                             ' passes the IsNot Nothing test below.
                             .Cells(intRow, m_chgCol).Text = "3"
                         Else
-                            If .Cells(intRow, m_chgCol).Value = "1" Then
+                            If .Cells(intRow, m_chgCol).Value = "1" OrElse .Cells(intRow, m_chgCol).Value = "3" Then
                                 flgUpdate = True
                             End If
                         End If
@@ -1064,18 +1076,18 @@ Exit_Block:
 
                 If eErrOut = Com01Def.Com01Err.LockErr Then
                     PO_ErrMsg = "他の端末または他の処理で処理中のため、追加処理ができませんでした。"
-                    PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("MOTO_KIJITU_MAE").ToString() & "])"
+                    PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("KIJITU_MAE").ToString() & "])"
                     KijituAdd = -115
                     GoTo Exit_Block
 
                 ElseIf eErrOut <> Com01Def.Com01Err.Ok Then
                     PO_ErrMsg = "納入先マスタの追加に失敗しました。"
-                    PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("MOTO_KIJITU_MAE").ToString() & "])"
+                    PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("KIJITU_MAE").ToString() & "])"
                     GoTo Exit_Block
 
                 ElseIf intKensu <> 1 Then
                     PO_ErrMsg = "追加データがありませんでした。"
-                    PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("MOTO_KIJITU_MAE").ToString() & "])"
+                    PO_ErrMsg = PO_ErrMsg & "(期日マスタ　入金手形の手形期日[" & ds.Tables("UpDate").Rows(PO_Row).Item("KIJITU_MAE").ToString() & "])"
 
                     GoTo Exit_Block
                 End If
