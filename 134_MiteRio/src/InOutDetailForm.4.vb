@@ -123,6 +123,8 @@ Partial Public Class InOutDetailForm
                 ' block's rows already added.
                 _subtotals(index).QuantityIn += CDec(PI_row("SUR_NYU"))
                 _subtotals(index).QuantityOut += CDec(PI_row("SUR_SYU"))
+                _subtotals(index).AmountIn += CDec(PI_row("JUR_NYU"))
+                _subtotals(index).AmountOut += CDec(PI_row("JUR_SYU"))
                 _subtotals(index).Total += CDec(PI_row("KIN"))
             Next
 
@@ -567,7 +569,7 @@ Partial Public Class InOutDetailForm
     ''' column 0 unchanged.
     ''' </summary>
     Private Sub spdMain_AutoSortedColumn(sender As Object, e As FarPoint.Win.Spread.AutoSortedColumnEventArgs) Handles spdMain.AutoSortedColumn
-        For index = 0 To _reportSheet.RowCount - 1
+        For index = 0 To _reportSheet.RowCount - 1 Step m_Joken.LineCount
             If _reportSheet.Cells(index, 0).Text <> "" Then
                 If index = 0 Then
                     _reportSheet.Cells(index, 1, index + m_Joken.LineCount - 1, _reportSheet.ColumnCount - 1).BackColor = Color.White
