@@ -518,7 +518,7 @@ Partial Public Class InOutDetailForm
                              "WHEN '710' THEN B.JUR " & _
                              "WHEN '711' THEN B.JUR " & _
                              "ELSE Null " & _
-                             "END) AS SUR_JUR "
+                             "END) AS JUR_NYU "
         typExpCol.SaveColNm = "JUR_NYU"
         typExpCol.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
         typExpCol.FormatStr = FK01.gstrFmtJurSyosuDisp
