@@ -1257,7 +1257,8 @@ Module MovementReportModule
             KeyNm.Add(ukeKey & "HinCdFr") : jokenTtl.Add("商品From") : Joken.Add(PI_Joken.HinCdFr)
             KeyNm.Add(ukeKey & "Hinmei_Like") : jokenTtl.Add("品名") : Joken.Add(PI_Joken.Hinmei_Like)
             KeyNm.Add(ukeKey & "HinNm2_Like") : jokenTtl.Add("規格・型番") : Joken.Add(PI_Joken.HinNm2_Like)
-            KeyNm.Add(ukeKey & "Hinmei_Like") : jokenTtl.Add("品名") : Joken.Add(PI_Joken.Hinmei_Like)
+            KeyNm.Add(ukeKey & "JurFr") : jokenTtl.Add("重量From") : Joken.Add(PI_Joken.JurFr)
+            KeyNm.Add(ukeKey & "JurTo") : jokenTtl.Add("重量To") : Joken.Add(PI_Joken.JurTo)
             KeyNm.Add(ukeKey & "SellByYmdFr") : jokenTtl.Add("賞味期限From") : Joken.Add(PI_Joken.SellByYmdFr)
             KeyNm.Add(ukeKey & "SellByYmdTo") : jokenTtl.Add("賞味期限To") : Joken.Add(PI_Joken.SellByYmdTo)
             KeyNm.Add(ukeKey & "IriSurFr") : jokenTtl.Add("入数From") : Joken.Add(PI_Joken.IriSurFr)
@@ -1536,6 +1537,10 @@ Module MovementReportModule
 
                 dr = dt.Rows.Find(ukeKey & "HinSyuCd") '品種
                 If Not dr Is Nothing Then .HinSyuCd = CStr(dr("UNYO_VAL"))
+                dr = dt.Rows.Find(ukeKey & "JurFr") '重量
+                If Not dr Is Nothing Then .JurFr = CStr(dr("UNYO_VAL"))
+                dr = dt.Rows.Find(ukeKey & "JurTo")
+                If Not dr Is Nothing Then .JurTo = CStr(dr("UNYO_VAL"))
                 dr = dt.Rows.Find(ukeKey & "SurFr") '数量
                 If Not dr Is Nothing Then .SurFr = CStr(dr("UNYO_VAL"))
                 dr = dt.Rows.Find(ukeKey & "SurTo")
