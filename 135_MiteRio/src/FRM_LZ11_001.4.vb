@@ -56,6 +56,12 @@ Partial Public Class FRM_LZ11_001
                 lngCtMax = m_dsGroup.Tables(0).Rows.Count - 1
             End If
 
+            Dim lngLastData As Integer = -1
+            For n As Integer = 0 To lngCtMax
+                GetZaikoGroup(n, drInfos)
+                If drInfos.Length <> 0 Then lngLastData = n
+            Next
+
             'ループ(シート数)
             For r As Integer = 0 To lngCtMax
 
@@ -254,7 +260,7 @@ Partial Public Class FRM_LZ11_001
                             '----------------------------------------
                             typTotalGou.Kuri_Sur += CDec(drInfos(i).Item("KURI_SUR"))           '繰越：数量
                             ' Runs across all sheets and is never cleared between groups. Its
-                            ' single output is the company total on the last group's sheet.
+                            ' single output is the company total on the last sheet created.
                             typTotalGou.Kuri_Jur += CDec(drInfos(i).Item("KURI_JUR"))           '繰越：重量
                             typTotalGou.Sir_Sur += CDec(drInfos(i).Item("SIR_SUR"))            '仕入：数量
                             typTotalGou.Sir_Jur += CDec(drInfos(i).Item("SIR_JUR"))            '仕入：重量
@@ -335,9 +341,9 @@ Partial Public Class FRM_LZ11_001
 
                         'ループ(各、ループ、会社計)『最後に出す』
                         '///////////////////////////////////////////////////////////////
-                        If r = lngCtMax Then
+                        If r = lngLastData Then
 
-                            ' The company total is added only on the sheet of the last group row.
+                            ' The company total is added only on the sheet of the last group with rows.
                             ' It follows that sheet's subtotal and covers every group shown.
                             .AddRows(.RowCount, 1)
                             lngPoint_RowAdd = .RowCount - 1
