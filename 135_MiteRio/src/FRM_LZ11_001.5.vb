@@ -102,10 +102,12 @@ Partial Public Class FRM_LZ11_001
             End If
 
             ' Process.Start returns Nothing when no new process was started.
-            If Process.Start(m_exePath_Zaidai, strThisProgramId) Is Nothing Then
-                errMsg = "プログラムの起動に失敗しました。" & vbCrLf & errMsg
-                Exit Sub
-            End If
+            Using startedProc As Process = Process.Start(m_exePath_Zaidai, strThisProgramId)
+                If startedProc Is Nothing Then
+                    errMsg = "プログラムの起動に失敗しました。" & vbCrLf & errMsg
+                    Exit Sub
+                End If
+            End Using
 
             '起動PGテーブルにInsert完了までループ
             Dim iLoopCount As Integer = 0
@@ -290,16 +292,19 @@ Partial Public Class FRM_LZ11_001
             FK01.FK01_WriteOpeLog("印刷", "期間: " + txtYmdFr.Text + ", 商品コード: " + txtHinCdFr.Text + " ～ " + txtHinCdTo.Text)
 
             Dim preview As New FRM_COM01_Preview("商品在庫一覧表", FK01.gstrMyTmpDirNm & "\商品在庫一覧表", selPrinterName)
-            preview.SetDocument(XlsxReport1.GetDocument("商品在庫一覧表"))
-            If chkPreview.Checked = True Then
-                Dim reportPage As System.Windows.Forms.Form = Me
-                preview.ShowDialog(reportPage)
-            Else
-                'プレビュー画面(非表示)を印刷
-                preview.PrintDirect()
-            End If
-            preview.Dispose()
-            preview = Nothing
+            Try
+                preview.SetDocument(XlsxReport1.GetDocument("商品在庫一覧表"))
+                If chkPreview.Checked = True Then
+                    Dim reportPage As System.Windows.Forms.Form = Me
+                    preview.ShowDialog(reportPage)
+                Else
+                    'プレビュー画面(非表示)を印刷
+                    preview.PrintDirect()
+                End If
+            Finally
+                preview.Dispose()
+                preview = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As New StackTrace()
