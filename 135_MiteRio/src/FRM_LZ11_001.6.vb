@@ -103,7 +103,7 @@ Partial Public Class FRM_LZ11_001
                             ' InvariantInfo keeps the "/" separator literal whatever the user's
                             ' culture is.
                             .Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
-                            .Cell("**期間").Value = "期間" & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo)
+                            .Cell("**期間").Value = "期間：" & Com06_DayFmt(m_Joken.KikanFr) & "～" & Com06_DayFmt(m_Joken.KikanTo)
 
                             'グループ項目（スプレッドにグループヘッダー行がある）
                             If m_dsGroup Is Nothing Then
@@ -239,8 +239,8 @@ Partial Public Class FRM_LZ11_001
                     End If
 
                     'ヘッダーにグループFrとGroupToあり and 小計印刷の場合 - 合計行を表示。
-                    If m_Joken.KaiPage_Souko <> 0 _
-                        Or m_Joken.KaiPage_Hinbnr <> 0 Then
+                    If (m_Joken.KaiPage_Souko <> 0 _
+                        Or m_Joken.KaiPage_Hinbnr <> 0) And drw.Length <> 0 Then
                         PrintTotalLine(tT, GroupNm, HinBnrTitle)
                         tT.Initialize()
                     End If
@@ -419,7 +419,7 @@ LABEL_PrintData_ExitTry:
 
                 '合計行をbold
                 Dim r As Integer = m_Design_StartRow + m_xlsOutRowCount        'シート上の合計行
-                .Pos(1, r, m_Design_Cols + 1, r + m_Design_Rows).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
+                .Pos(1, r, m_Design_Cols + 1, r + m_Design_Rows - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
                 '罫線設定
                 If PrintKeisen() < 0 Then
                     GoTo LABEL_PrintTotalLine_ExitTry

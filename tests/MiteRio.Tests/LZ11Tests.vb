@@ -79,7 +79,7 @@ Public Class LZ11Tests
         Using pkg As New ExcelPackage(New FileInfo(Path.Combine(m_dir, "商品在庫一覧表.xlsx")))
             Dim ws As ExcelWorksheet = pkg.Workbook.Worksheets(1)
             Assert.DoesNotContain(ws.Cells, Function(c) c.Value IsNot Nothing AndAlso CStr(c.Text).StartsWith("**"))
-            Assert.Contains("期間2026/12/01～2026/12/31", ws.Cells("C3").Text)
+            Assert.Contains("期間：2026/12/01～2026/12/31", ws.Cells("C3").Text)
             Dim row As Integer = ws.Cells.First(Function(c) CStr(c.Text).Trim = "ZTH11").Start.Row
             Assert.Equal(New String() {"Ｚ在庫品", "10", "6", "4", "0", "12"},
                          {ws.Cells(row, 3).Text, ws.Cells(row, 9).Text, ws.Cells(row, 10).Text, ws.Cells(row, 11).Text, ws.Cells(row, 12).Text, ws.Cells(row, 13).Text})
