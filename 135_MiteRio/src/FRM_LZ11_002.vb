@@ -70,7 +70,12 @@ Public Class FRM_LZ11_002
             End With
 
             '画面コントロール初期化
-            If InitControl(strErrMsg) < 0 Then Exit Sub
+            If InitControl(strErrMsg) < 0 Then
+                ' InitControl has already shown its message.
+                strErrMsg = ""
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Exit Sub
+            End If
 
             Dim strPrintName As String = ""
             Dim strWanPrinterName As String = ""
