@@ -660,7 +660,7 @@ Partial Public Class FRM_LZ16_001
                 wk_Sort = wk_Sort & "SOUKO_CD,"
             End If
             wk_Sort = wk_Sort & "HIN_CD"
-            If MDL_LZ16_Main.m_Joken.KaiPage_Souko <> 0 Then
+            If m_dsGroup IsNot Nothing Then
                 Dim GrpRow As String = "" 'グループの抽出条件
                 Dim colArr() As String = New String() {}
                 Dim colStr As String = ""
@@ -1378,7 +1378,7 @@ Partial Public Class FRM_LZ16_001
                 .Cell("**過不足数量", 0, outRow).Value = PI_typTotal.Kafusoku_Sur
                 Dim count As Integer = m_Design_StartRow + Me.m_xlsOutRowCount
                 ' Column 1 to m_Design_Cols + 1 covers all nine report columns of the total row.
-                .Pos(1, count, m_Design_Cols + 1, count + m_Design_Rows).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
+                .Pos(1, count, m_Design_Cols + 1, count + m_Design_Rows - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
                 If PrintKeisen() < 0 Then
                     Exit Try
                 End If
