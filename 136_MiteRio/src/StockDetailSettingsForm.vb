@@ -31,8 +31,11 @@ Public Class StockDetailSettingsForm
             txtHinKbn4.Text = ""
             txtHinKbn5.Text = ""
             ' InitControl overwrites the blanks above with the values in m_Joken. If it fails, the
-            ' printer list stays empty and Finally sets DialogResult to Abort.
+            ' printer list stays empty and DialogResult is set to Abort.
             If InitControl(strMsg) < 0 Then
+                ' InitControl has already shown the message.
+                strMsg = ""
+                Me.DialogResult = DialogResult.Abort
                 Exit Sub
             End If
             Dim strComboSelect As String = ""
