@@ -496,6 +496,8 @@ EndProc:
                                            {"ワーク１作成中", "データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
+            If m_mode = MyMode.Hyoji Then SubChangeMode(MyMode.Init)
+
             '***データ抽出処理
             If GetZanItiranData() < 0 Then Exit Sub
             '***データ印字処理
@@ -833,10 +835,18 @@ EndProc:
                     PrtKeep = m_dsGroup.Tables(0).Rows.Count - 1
                 End If
 
+                ' The grand total goes on the sheet of the last group that has rows.
+                Dim LastPrt As Integer = PrtKeep
+                Do While LastPrt > 0
+                    If GetZaikoGroup(LastPrt, dr) < 0 Then GoTo EndProc
+                    If dr.Length <> 0 Then Exit Do
+                    LastPrt -= 1
+                Loop
+
                 For iPrt As Integer = 0 To PrtKeep
 
                     '集計テーブル内を検索
-                    GetZaikoGroup(iPrt, dr)
+                    If GetZaikoGroup(iPrt, dr) < 0 Then GoTo EndProc
                     '存在する場合
                     If dr.Length <> 0 Then
                         rCount = rCount + 1
@@ -1077,9 +1087,9 @@ EndProc:
                                 jj = jj + 1
 
                             End If
-                            ' The grand total goes on the sheet of the last group pass. By then
+                            ' The grand total goes on the sheet of the last group with rows. By then
                             ' SontyoTotal has added the rows of every sheet before it.
-                            If iPrt = PrtKeep Then
+                            If iPrt = LastPrt Then
                                 '集計行追加
                                 .AddRows(.RowCount, 1)
                                 Row_Vals = .RowCount - 1
@@ -1354,14 +1364,17 @@ EndProc:
 
             'プレビュー画面を表示
             Dim frmP As New FRM_COM01_Preview("商品損益一覧表", gstrMyTmpDirNm & "\商品損益一覧表", OstPrinter)
-            ' The name must be the same one PrintData passes to Report.Start.
-            frmP.SetDocument(XlsxReport1.GetDocument("商品損益一覧表"))
-            If chkPreview.Checked Then
-                frmP.ShowDialog(Me)
-            Else
-                frmP.PrintDirect()
-            End If
-            frmP.Dispose()
+            Try
+                ' The name must be the same one PrintData passes to Report.Start.
+                frmP.SetDocument(XlsxReport1.GetDocument("商品損益一覧表"))
+                If chkPreview.Checked Then
+                    frmP.ShowDialog(Me)
+                Else
+                    frmP.PrintDirect()
+                End If
+            Finally
+                frmP.Dispose()
+            End Try
             frmP = Nothing
 
         Catch ex As Exception
@@ -1774,7 +1787,7 @@ EndProc:
                     End If
 
                     '改ページ指定が有り時の中間出力 
-                    If m_Joken.KaiPage_Hinbnr <> 0 Then
+                    If m_Joken.KaiPage_Hinbnr <> 0 AndAlso dr.Length <> 0 Then
 
                         ' The subtotal is printed after a group's rows and before the next group's
                         ' forced page break, so it stays on the group's last page.
