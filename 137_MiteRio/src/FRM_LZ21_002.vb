@@ -279,10 +279,6 @@ Public Class FRM_LZ21_002
                         & st.GetMethod().ReflectedType.ToString() _
                         & vbCrLf _
                         & st.GetMethod().Name
-        Finally
-            If PO_ErrMsg <> "" Then
-                MessageBox.Show(PO_ErrMsg, "商品損益一覧表", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-            End If
         End Try
 
     End Function
