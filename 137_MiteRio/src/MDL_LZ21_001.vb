@@ -49,6 +49,7 @@ Module MDL_LZ21_001
             HinBnrCd3 = ""
             HinBnrCd4 = ""
             HinBnrCd5 = ""
+            HinBnrCd6 = ""
             KaiPage_Hinbnr = 0
             Jogai_AllZero = False
             Hyojo_Sur = True
