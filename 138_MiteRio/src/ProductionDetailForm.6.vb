@@ -545,6 +545,14 @@ PendFC_RetInt:
                 XlsxReport1.Cell("**並べ替え２タイトル").Value = m_Joken.Key(2)
                 XlsxReport1.Cell("**並べ替え３タイトル").Value = m_Joken.Key(3)
 
+                If m_Joken.GokeiType = ProductionDetailReport.enmGokeiType.Kansei Then
+                    XlsxReport1.Cell("**数量タイトル").Value = "生産数量"
+                    XlsxReport1.Cell("**金額タイトル").Value = "受入金額"
+                Else
+                    XlsxReport1.Cell("**数量タイトル").Value = "所要数量"
+                    XlsxReport1.Cell("**金額タイトル").Value = "払出金額"
+                End If
+
                 XlsxReport1.Cell("**作成日").Value = Now.ToString("yyyy/MM/dd", System.Globalization.DateTimeFormatInfo.InvariantInfo) & "作成"
 
                 m_xlsOutRowCount = 0
