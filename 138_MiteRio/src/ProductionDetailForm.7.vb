@@ -280,7 +280,7 @@ Partial Public Class ProductionDetailForm
         '-- 完成品_addNo2
         typExp = New FK12.gtypExpCol
         typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR2 & "コード" 'ヘッダタイトル
-        typExp.SqlColNm = "HN.HIN_BNR_CD2 AS KAN_HIN_BNR_CD2"          'SELECT文の編集
+        typExp.SqlColNm = "KanHN.HIN_BNR_CD2 AS KAN_HIN_BNR_CD2"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD2"            'データベース保存名称
         typExp.XlsDataType = FK12.enmExpExcelFormat.xlText 'Excelデータ属性
         FK12.gusrFK12_ColEdit.Add(typExp)
@@ -328,7 +328,7 @@ Partial Public Class ProductionDetailForm
         '-- 完成品_addNo5
         typExp = New FK12.gtypExpCol
         typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR5 & "コード" 'ヘッダタイトル
-        typExp.SqlColNm = "HN.HIN_BNR_CD5 AS KAN_HIN_BNR_CD5"          'SELECT文の編集
+        typExp.SqlColNm = "KanHN.HIN_BNR_CD5 AS KAN_HIN_BNR_CD5"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD5"            'データベース保存名称
         typExp.XlsDataType = FK12.enmExpExcelFormat.xlText 'Excelデータ属性
         FK12.gusrFK12_ColEdit.Add(typExp)
@@ -344,7 +344,7 @@ Partial Public Class ProductionDetailForm
         '-- 完成品_addNo6
         typExp = New FK12.gtypExpCol
         typExp.JpnColNm = "完成品_" & FK01.gstrHIN_BNR6 & "コード" 'ヘッダタイトル
-        typExp.SqlColNm = "HN.HIN_BNR_CD6 AS KAN_HIN_BNR_CD6"          'SELECT文の編集
+        typExp.SqlColNm = "KanHN.HIN_BNR_CD6 AS KAN_HIN_BNR_CD6"          'SELECT文の編集
         typExp.SaveColNm = "KAN_HIN_BNR_CD6"            'データベース保存名称
         typExp.XlsDataType = FK12.enmExpExcelFormat.xlText 'Excelデータ属性
         FK12.gusrFK12_ColEdit.Add(typExp)
