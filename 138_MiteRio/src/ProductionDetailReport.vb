@@ -699,10 +699,10 @@ Module ProductionDetailReport
             If .StartYmdTo <> "" Then sbJoken.AppendLine("H.START_YMD <= '" & SqlStr(.StartYmdTo) & "' AND ")
             If .EndYmdFr <> "" Then sbJoken.AppendLine("H.END_YMD >= '" & SqlStr(.EndYmdFr) & "' AND ")
             If .EndYmdTo <> "" Then sbJoken.AppendLine("H.END_YMD <= '" & SqlStr(.EndYmdTo) & "' AND ")
-            ' The slip-number range is compared with H.DATA_NO as a number. Trim lets a value of
+            ' The slip-number range is compared with H.DEN_NO as a number. Trim lets a value of
             ' only spaces count as unset, which the other fields do not do.
-            If Trim(.DenNoFr) <> "" Then sbJoken.AppendLine("H.DATA_NO >= " & SqlNum(.DenNoFr) & " AND ")
-            If Trim(.DenNoTo) <> "" Then sbJoken.AppendLine("H.DATA_NO <= " & SqlNum(.DenNoTo) & " AND ")
+            If Trim(.DenNoFr) <> "" Then sbJoken.AppendLine("H.DEN_NO >= " & SqlNum(.DenNoFr) & " AND ")
+            If Trim(.DenNoTo) <> "" Then sbJoken.AppendLine("H.DEN_NO <= " & SqlNum(.DenNoTo) & " AND ")
             If .KanseiHinCd <> "" Then sbJoken.AppendLine("H.KANSEIHIN_CD = '" & SqlStr(.KanseiHinCd) & "' AND ")
             ' LOWER on both sides makes the match case-insensitive whatever the column collation.
             ' The N prefix keeps the pattern Unicode, and the surrounding % lets it match anywhere
@@ -2725,7 +2725,7 @@ Module ProductionDetailReport
 
             '倉庫マスタ
             sbSelect.AppendLine("LEFT JOIN M50_SOUKO AS KanSO ON " & _
-                                " KanSO.SOUKO_CD = B.SOUKO_CD AND " & _
+                                " KanSO.SOUKO_CD = H.SOUKO_CD AND " & _
                                 "KanSO.KAISYA_CD = '" & gstrKaiCd & "' ")
 
             '伝区マスタ
