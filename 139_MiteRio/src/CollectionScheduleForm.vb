@@ -330,6 +330,7 @@ Public Class CollectionScheduleForm
             End If
 
             sheet1 = Nothing
+            RtnCod = 0
         Catch ex As Exception
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
