@@ -341,8 +341,9 @@ Partial Public Class CustomerEntryForm
                 Dim myText As String = itemMenu.Text
                 Select Case myText
                     Case "初期値設定(&D)"
-                        Dim frmDefault As MasterDefaultsForm = New MasterDefaultsForm()
-                        Call frmDefault.ShowDialog(Me)
+                        Using frmDefault As MasterDefaultsForm = New MasterDefaultsForm()
+                            Call frmDefault.ShowDialog(Me)
+                        End Using
                     Case Else
                 End Select
 
