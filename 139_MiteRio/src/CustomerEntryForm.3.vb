@@ -557,10 +557,9 @@ Partial Public Class CustomerEntryForm
                 If SetSpdCellLock_ByLine(PI_FirstRow, PI_LastRow, PO_ErrMsg) < 0 Then Exit Function
             Else                                                                '追加権限なし（入力不可）
                 With spdMaster
-                    ' This range starts at column 1, so it also sets the delete check column to
-                    ' UnEditable_Skip, replacing the state given to it above. The Locked flag set
-                    ' above is left as it was.
-                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                    ' This range starts at column 2, so the delete check column keeps the state
+                    ' and the Locked flag given to it above.
+                    SpdComm.SetCellState(.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                 End With
 
 
