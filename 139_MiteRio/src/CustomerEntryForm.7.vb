@@ -294,14 +294,13 @@ Partial Public Class CustomerEntryForm
             Exit Sub
         End If
 
-        ' Every check from here to the final clear sits in the Else of this test, so the clear at
-        ' the bottom never runs for the 締日 boxes.
+        ' Every check from here to the final clear sits in the Else of this test, so the 締日 boxes
+        ' clear the label in their own branch.
         If sender Is cboSimeYmd1 _
         OrElse sender Is cboSimeYmd2 _
         OrElse sender Is cboSimeYmd3 Then
             ' Which text appears depends on the 締切形式 radio checked when the box gains focus. With
-            ' radSimeTudo checked neither branch runs, nothing is assigned, and lblSetumei keeps
-            ' the text of the previously focused field.
+            ' radSimeTudo checked neither branch runs and lblSetumei is cleared.
             If radSimeTuki.Checked Then
                 lblSetumei.Text = "【締日】リストから選択してください。末日は99です。締日１は必須入力です。請求先依存の項目です。請求先として使用する得意先のみ設定できます。"
                 Exit Sub
@@ -310,6 +309,7 @@ Partial Public Class CustomerEntryForm
                 lblSetumei.Text = "【締日】リストから選択してください。91=月曜、92=火曜、93=水曜、94=木曜、95=金曜、96=土曜、97=日曜です。請求先依存の項目です。請求先として使用する得意先のみ設定できます。"
                 Exit Sub
             End If
+            lblSetumei.Text = ""
         Else
 
             If sender Is AllCollectorCodeBox Then
