@@ -72,6 +72,7 @@ Partial Public Class CustomerEntryForm
             ' failure to RunWorkerCompleted.
             e.Result = -255
 
+            Me.Invoke(New MethodInvoker(Sub()
             With MDL_M32_Main.m_clsToksk.m_Joken
                 ' The additions below use +=, so they depend on this reset. Without it they would
                 ' keep adding onto the previous search's values.
@@ -163,6 +164,7 @@ Partial Public Class CustomerEntryForm
                     End If
                 End With
             End If
+            End Sub))
 
             ' GetToksk fills m_tokskData, which bgWorkerHyoji_RunWorkerCompleted reads after this
             ' returns. On a negative return, e.Result stays -255.
