@@ -401,7 +401,7 @@ Public Class FRM_M32_003
                 ' be the last used slot. For example, 10 < 20 < 99 passes and 20, 10 fails. A slot
                 ' set to "0" is left out of the comparison with the slot before it.
                 If (Me.cboSimeYmd2.Text <> "0" And Val(Me.cboSimeYmd1.Text) >= Val(Me.cboSimeYmd2.Text)) _
-                    Or (Me.cboSimeYmd3.Text <> "0" And Val(Me.cboSimeYmd2.Text) >= Val(Me.cboSimeYmd3.Text)) Then
+                    Or (Me.cboSimeYmd3.Text <> "0" And Math.Max(Val(Me.cboSimeYmd1.Text), Val(Me.cboSimeYmd2.Text)) >= Val(Me.cboSimeYmd3.Text)) Then
                     strErrMsg = "締日は　締日1＜締日2＜締日3　でなければいけません"
                     Me.ActiveControl = Me.cboSimeYmd1
                     Exit Sub
