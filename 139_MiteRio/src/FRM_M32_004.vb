@@ -26,13 +26,13 @@ Public Class FRM_M32_004
 
                     '入力チェック
                     iRet = MDL_M32_Main.m_clsToksk.CheckCd_Lower(Me.txtNewTokskCd.Text, sErr)
-                    ' Only -100 updates the label; other negative results leave the label and
-                    ' button as they are, and any text put in sErr is shown by Finally.
+                    ' Only -100 updates the label; any negative result disables the button,
+                    ' and any text put in sErr is shown by Finally.
                     If iRet < 0 Then
+                        Me.btnOk.Enabled = False
                         If iRet = -100 Then
                             '登録済み
                             Me.lblSetumei.Text = "この得意先コードは既に登録されています。"
-                            Me.btnOk.Enabled = False
                         End If
                         Exit Sub
                     End If
@@ -87,9 +87,10 @@ Public Class FRM_M32_004
             Case Keys.F5
                 e.Handled = True
 
-                ' The OK handler runs CdCheck again itself, so F5 goes through the same check
-                ' whether or not the button is enabled.
-                btnOk_Click(Nothing, Nothing)
+                ' F5 acts like the button, so it only confirms when the button is enabled.
+                If Me.btnOk.Enabled Then
+                    btnOk_Click(Nothing, Nothing)
+                End If
 
         End Select
 
@@ -139,6 +140,11 @@ Public Class FRM_M32_004
 
         End Try
 
+    End Sub
+
+    Private Sub txtNewTokskCd_TextChanged(sender As Object, e As EventArgs) Handles txtNewTokskCd.TextChanged
+        ' An edited code must pass the Enter check again before OK or F5 confirms it.
+        Me.btnOk.Enabled = False
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
