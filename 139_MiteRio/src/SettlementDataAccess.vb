@@ -259,7 +259,6 @@ Public Module SettlementDataAccess
             Record.Length = 0
             Record.Append("SELECT YOTE.*, ")
             Record.Append(" IsNull(H.DEN_NO, 0) AS DEN_NO, ")
-            Record.Append(" IsNull(H.DEN_NO, 0) AS DEN_NO, ")
             ' The same label mapping is applied to the KAISYU_SYU_FL column of the payment
             ' schedule table.
             Record.Append(" CASE YOTE.KAISYU_SYU_FL WHEN " & 1 & " THEN '振込' WHEN " & 2 & " THEN '現金' WHEN " & 3 & " THEN '手形' WHEN " & 4 & " THEN '小切手' WHEN " & 5 & " THEN '口振' ELSE '指定無し' END AS KAISYU_SYU_NM, ")
