@@ -1155,6 +1155,7 @@ Public Class CLS_M34_Chokuso
             Nm_Like = ""
             Km_Like = ""
             Rm_Like = ""
+            SirskCd = ""
             PostNo = ""
             Adr_Like = ""
             Phone = ""
