@@ -524,6 +524,7 @@ Partial Public Class DirectDestinationForm
             e.Result = -255
 
             '検索条件セット
+            Me.Invoke(New MethodInvoker(Sub()
             With m_clsChokuso.m_Joken
                 .Initialize()
                 ' A blank tag on the selected office leaves BusinessCode unset after Initialize,
@@ -546,6 +547,7 @@ Partial Public Class DirectDestinationForm
                     End If
                 End If
             End With
+            End Sub))
 
             If m_clsChokuso.GetChokuso(m_chokusoData, FncName) < 0 Then
                 Exit Try
