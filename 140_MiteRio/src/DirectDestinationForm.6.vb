@@ -407,7 +407,7 @@ Partial Public Class DirectDestinationForm
             e.Result = intRtn
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -420,9 +420,12 @@ Partial Public Class DirectDestinationForm
         Dim strMsg As String = ""
 
         Try
-            ' -255 is the failure value from DoWork, whether KousinChokuso returned it or threw
-            ' before setting a result.
-            If CInt(e.Result) = -255 Then
+            ' -255 is the failure value returned by KousinChokuso; an exception thrown in DoWork
+            ' arrives in e.Error.
+            If e.Error IsNot Nothing Then
+                FK01_FncToTopGamenEx(Me.Handle, strMsg)
+                strMsg = e.Error.Message & If(strMsg <> "", ControlChars.CrLf & strMsg, "")
+            ElseIf CInt(e.Result) = -255 Then
                 FK01_FncToTopGamenEx(Me.Handle, strMsg)
             ElseIf m_curTaisyo = enmTaisyo.Itiran Then
                 ShowItiranPanel()
