@@ -72,4 +72,11 @@ Public Class FRM_M34_004
         Close()
     End Sub
 
+    ''' <summary>
+    ''' Any edit to the code needs a new check with Enter before OK.
+    ''' </summary>
+    Private Sub txtNewChokusoCd_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNewChokusoCd.TextChanged
+        btnOk.Enabled = False
+    End Sub
+
 End Class
