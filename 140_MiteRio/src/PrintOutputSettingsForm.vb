@@ -448,7 +448,7 @@ Public Class PrintOutputSettingsForm
                 File.Delete(Db2ListFmt.m_FileName)
             Catch ex As Exception
                 MessageBox.Show("既存ファイルの削除に失敗しました" & vbCrLf & ex.Message, "直送先登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-                Exit Try
+                Return
             End Try
 
 
@@ -751,7 +751,7 @@ Public Class PrintOutputSettingsForm
                 Dim intCol As Integer
 
                 Dim strData As String
-                ' Header names are always joined with a tab, not PI_Kugiri, and are never wrapped
+                ' Header names are joined with PI_Kugiri, like the data rows, and are never wrapped
                 ' in PI_Kakomi.
                 If PI_ColTitle = True Then
                     '項目名を書き込み
@@ -760,7 +760,7 @@ Public Class PrintOutputSettingsForm
 
                         For intCol = 0 To .Count - 1
                             If intCol <> 0 Then
-                                strOutMsg = strOutMsg & vbTab
+                                strOutMsg = strOutMsg & PI_Kugiri
                             End If
                             strOutMsg = strOutMsg & .Item(intCol).JpnColNm
                         Next
@@ -847,6 +847,7 @@ Public Class PrintOutputSettingsForm
 
     Private Function MakeExcel_Direct(ByRef PI_OutList As List(Of MstDef.gtypMstListKoumoku), ByRef PI_FileNm As String, ByRef PO_ErrMsg As String) As Integer
         Dim drwCurM34 As DataSet = Nothing
+        Dim Pck As OfficeOpenXml.ExcelPackage = Nothing
         Dim intRecCnt As Integer
         Dim strOutMsg As String = ""
         MakeExcel_Direct = -255
@@ -883,7 +884,7 @@ Public Class PrintOutputSettingsForm
                 objInfo.Delete()
                 objInfo = New System.IO.FileInfo(PI_FileNm)
             End If
-            Dim Pck As New OfficeOpenXml.ExcelPackage(objInfo)
+            Pck = New OfficeOpenXml.ExcelPackage(objInfo)
             Dim wkst As OfficeOpenXml.ExcelWorksheet = Pck.Workbook.Worksheets.Add("Sheet1")
 
             Dim lngXlsRow As Integer
@@ -964,6 +965,10 @@ Public Class PrintOutputSettingsForm
             Dim sf As System.Diagnostics.StackFrame = st.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString & vbCrLf & sf.GetMethod.Name
         Finally
+            If Pck IsNot Nothing Then
+                Pck.Dispose()
+                Pck = Nothing
+            End If
             If drwCurM34 IsNot Nothing Then
                 drwCurM34.Dispose()
                 drwCurM34 = Nothing
