@@ -134,7 +134,7 @@ Partial Public Class FRM_M42_001
                 ' at index 0 must already exist, or RemoveAt throws.
                 cboItiranCombo.Items.RemoveAt(0)
                 cboItiranCombo.Items.Insert(0, New ListItem(New SubItem(CreateSimeTypeString(m_curRow), "", ContentAlignment.MiddleLeft, False, True)))
-                cboItiranCombo.Items(cboItiranCombo.Items.Count - 1).Tag = "0"
+                cboItiranCombo.Items(0).Tag = "0"
                 cboItiranCombo.SelectedIndex = 0
 
                 ' Must come after SelectedIndex = 0, because the combo's Text is what gets stored
