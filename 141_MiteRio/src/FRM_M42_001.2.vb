@@ -59,10 +59,13 @@ Partial Public Class FRM_M42_001
             '------------------------------
             Dim intRtn As Integer
             intRtn = SetSpdDefine()
-            ' A non-zero result ends the constructor here, so none of the later setup runs: the
+            ' A non-zero result aborts the form here, so none of the later setup runs: the
             ' data classes, the combos, the search defaults and the title menu. No message is
             ' shown unless strMsg was already filled.
-            If intRtn <> 0 Then Exit Sub
+            If intRtn <> 0 Then
+                Me.DialogResult = Windows.Forms.DialogResult.Abort
+                Exit Sub
+            End If
 
             '------------------------------
             'Class生成
@@ -391,6 +394,7 @@ Partial Public Class FRM_M42_001
                         Dim frmInitVal As FRM_M42_005
                         frmInitVal = New FRM_M42_005
                         frmInitVal.ShowDialog(Me)
+                        frmInitVal.Dispose()
                 End Select
             End If
 
