@@ -785,9 +785,9 @@ Partial Public Class FRM_M42_001
                 Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, L_SPDPoint_Start, PI_LastRow, L_SPDPoint_Start, SpdComm.genmCellState.UnEditable_Skip)
                 L_SPDPoint_Start = 38
                 Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, L_SPDPoint_Start, PI_LastRow, L_SPDPoint_Start, SpdComm.genmCellState.UnEditable_Skip)
-                ' Column 39 is locked the same way as the columns around it. Column 40 is not
+                ' Column 40 is locked the same way as the columns around it. Column 39 is not
                 ' relocked here, so it stays editable from the broad unlock above.
-                L_SPDPoint_Start = 39
+                L_SPDPoint_Start = 40
                 Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, L_SPDPoint_Start, PI_LastRow, L_SPDPoint_Start, SpdComm.genmCellState.UnEditable_Skip)
 
 
