@@ -269,7 +269,11 @@ Partial Public Class FRM_M42_001
                         SyoriBtnChg(SyoriBtnIdxCom.F9, SyoriBtnState.OutOfUse)
                     End If
                     'F10　　　　　  一覧表示ボタン
-                    SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+                    If m_kengenHyj = True Then
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.CanUse)
+                    Else
+                        SyoriBtnChg(SyoriBtnIdxCom.F10, SyoriBtnState.OutOfUse)
+                    End If
                     'F11　　　　　　前へボタン
                     If m_kengenAdd = True Then
                         SyoriBtnChg(SyoriBtnIdxCom.F11, SyoriBtnState.CanUse)
