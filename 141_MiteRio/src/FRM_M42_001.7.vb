@@ -611,7 +611,7 @@ Partial Public Class FRM_M42_001
                     .Cells(m_curRow, 77).Text = txtItiranMstCd.m_Nm1
 
                 Case 78
-                    .Cells(m_curRow, 78).Text = txtItiranMstCd.m_Rm
+                    .Cells(m_curRow, 79).Text = txtItiranMstCd.m_Rm
 
             End Select
         End With
