@@ -65,7 +65,7 @@ Partial Public Class FRM_M42_001
                 End If
 
                 '検索キー入力欄
-                txtJoken.Text = Trim(txtJoken.Text)
+                Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub() txtJoken.Text = Trim(txtJoken.Text)))
                 ' Only one key field is set: code when radSearchCd is checked, else Km when
                 ' radSearchKm is checked, else Nm. An empty key sets none of them.
                 If txtJoken.Text <> "" Then
@@ -355,8 +355,8 @@ Partial Public Class FRM_M42_001
         Try
             Call Me.HideEditor(True)
 
-            Me.Enabled = True
-            Me.Cursor = System.Windows.Forms.Cursors.Default
+            Me.Enabled = False
+            Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
             Call Ani_ProgressRev1.EndDsp()
 
             Select Case m_curTaisyo
