@@ -335,7 +335,8 @@ Partial Public Class FRM_M42_001
                                                 & "必要に応じて支払伝票を修正してください。" & vbCrLf _
                                                 & "このまま続行してもよろしいですか？", "仕入先登録", _
                                             MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.No Then
-                                Me.ActiveControl = txtFbTesuryo
+                                intErrRow = i_RowIndx
+                                If CDec(.Cells(i_RowIndx, 101).Value) <> m_sirskData(i_RowIndx).FB_TESURYO Then intErrCol = 101 Else intErrCol = 98
                                 GoTo errExit
                             End If
                         End If
