@@ -76,7 +76,9 @@ Public Class FRM_M42_004
                 Me.Close()
             Case Keys.F5
                 e.Handled = True
-                btnOk_Click(Nothing, Nothing)
+                If btnOk.Enabled Then
+                    btnOk_Click(Nothing, Nothing)
+                End If
         End Select
     End Sub
 
@@ -84,6 +86,10 @@ Public Class FRM_M42_004
         '処理終了
         DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
+    End Sub
+
+    Private Sub txtNewSirskCd_TextChanged(sender As Object, e As EventArgs) Handles txtNewSirskCd.TextChanged
+        btnOk.Enabled = False
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
