@@ -69,14 +69,14 @@ Public Class FRM_M52_ItiranCol
 
     ''' <summary>
     ''' KeyPreview is set on the form, so F5 reaches here whichever control has focus and runs the
-    ''' same code as the OK button.
+    ''' same code as the OK button while that button is enabled.
     ''' </summary>
     Private Sub FRM_M52_ItiranCol_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
 
         Select Case e.KeyCode
             Case Keys.F5
                 e.Handled = True
-                Call btnOk_Click(Nothing, Nothing)
+                If btnOk.Enabled Then Call btnOk_Click(Nothing, Nothing)
 
         End Select
 
