@@ -335,13 +335,14 @@ Partial Public Class ProductMasterForm
                 Select Case tmi.Text
 
                     Case "初期値設定(&D)"
-                        Dim clsFrm As New MasterDefaultsForm
-                        If clsFrm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
-                            Exit Sub
-                        End If
+                        Using clsFrm As New MasterDefaultsForm
+                            If clsFrm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
+                                Exit Sub
+                            End If
+                        End Using
 
                     Case "一覧表示項目設定(&I)"
-                        Dim clsFrm As New FRM_M52_ItiranCol
+                        Using clsFrm As New FRM_M52_ItiranCol
 
                         ' Loads m_itiranColSelect from the settings file first if it is not yet
                         ' loaded.
@@ -359,6 +360,7 @@ Partial Public Class ProductMasterForm
 
                         '一覧列表示の切り替え
                         SetColumnHyoji_Itiran()
+                        End Using
 
                 End Select
 
