@@ -91,9 +91,11 @@ Partial Public Class ProductMasterForm
                                            , PI_LastRow, lngColumn2, SpdComm.genmCellState.UnEditable_Skip)
 
                 ' Runs last so its value-dependent states override the fixed ones above. It
-                ' overwrites PO_ErrMsg, and its return value is not checked, so this function
-                ' still returns 0 when the inner call fails.
-                Call SetSpdCellLock_ByVal(PI_FirstRow, PI_LastRow, PO_ErrMsg)
+                ' overwrites PO_ErrMsg, and when the inner call fails this function returns
+                ' -255 as well.
+                If SetSpdCellLock_ByVal(PI_FirstRow, PI_LastRow, PO_ErrMsg) < 0 Then
+                    Return intRtn
+                End If
 
             Else
 
