@@ -31,7 +31,7 @@ Partial Public Class ProductMasterForm
 				If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) Then
 					SpdComm.SetCellState(spdMaster.ActiveSheet, PI_Row, enmCol.Code, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)	'ReadOnly & 編集背景
 					.Cells(PI_Row, enmCol.Code, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
-					.RowHeader.Rows.Item(m_curRow).BackColor = gcolorChangeRow
+					.RowHeader.Rows.Item(PI_Row).BackColor = gcolorChangeRow
 
 				Else
 
