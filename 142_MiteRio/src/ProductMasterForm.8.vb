@@ -478,6 +478,7 @@ Partial Public Class ProductMasterForm
             ' failed load from a good one.
             e.Result = -255
 
+            Me.Invoke(New MethodInvoker(Sub()
             With MDL_M52_Main._product.m_Joken
                 ' The conditions object is shared at module level and reused for every load. It is
                 ' reset first so no filter from an earlier load survives.
@@ -557,6 +558,7 @@ Partial Public Class ProductMasterForm
                 End If
 
             End With
+                                        End Sub))
             ' A negative return means failure with strMsg already filled, and e.Result stays -255.
             If MDL_M52_Main._product.GetHin(m_hinData, strMsg) < 0 Then
                 Exit Try
