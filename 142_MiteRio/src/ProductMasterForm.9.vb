@@ -64,10 +64,9 @@ Partial Public Class ProductMasterForm
                 sv.Cells(0, 43, sv.RowCount - 1, 43).StyleName = C_STYLENAME_DELCHK         '弥生用仮補助計上F
                 sv.Cells(0, 44, sv.RowCount - 1, 44).StyleName = C_STYLENAME_TEXT_RIGHT     '弥生用仮補助(部門)
                 sv.Cells(0, 46, sv.RowCount - 1, 46).StyleName = C_STYLENAME_TEXT_RIGHT     '弥生用仮補助(大臣)
-                ' The price style covers columns 68 through 101 only. Columns 102 to 105 are also
-                ' filled with prices below, but they keep the text style from the earlier range
-                ' call.
-                sv.Cells(0, 68, sv.RowCount - 1, 101).StyleName = C_STYLENAME_TANKA         '単価
+                ' The price style covers columns 68 through 105, all of the columns filled with
+                ' prices below.
+                sv.Cells(0, 68, sv.RowCount - 1, 105).StyleName = C_STYLENAME_TANKA         '単価
                 sv.Cells(0, 115, sv.RowCount - 1, 115).StyleName = C_STYLENAME_INTEGER      '入力回数
 
 
