@@ -307,7 +307,7 @@ Partial Public Class CLS_M52_Hin
                 strSQL.AppendLine(" HN.TANA_HOU = " & CType(.TanaHou, Integer) & " AND ")
             End If
             If .GenkaHou <> enmFindGenkaHou.All Then
-                strSQL.AppendLine(" HN.TANA_HOU = " & CType(.GenkaHou, Integer) & " AND ")
+                strSQL.AppendLine(" HN.GENKA_HOU = " & CType(.GenkaHou, Integer) & " AND ")
             End If
             If .TokskCd <> "" Then
                 strSQL.AppendLine(" HN.TOKSK_CD = '" & Replace(.TokskCd, "'", "''") & "' AND ")
