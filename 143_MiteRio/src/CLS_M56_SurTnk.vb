@@ -273,10 +273,12 @@ Public Class CLS_M56_SurTnk
 
             If PI_TokskCd.Trim() = "" Then
                 PO_ErrMsg = "得意先コードが指定されていません"
+                Exit Try
             End If
 
             If PI_HinCd.Trim() = "" Then
                 PO_ErrMsg = "商品コードが指定されていません"
+                Exit Try
             End If
 
             ' This replaces any search conditions the caller had put in m_Joken. A later
