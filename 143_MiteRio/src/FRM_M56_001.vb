@@ -159,7 +159,7 @@ Public Class FRM_M56_001
             '単価区分設定（再表示時にも呼び出すため記載）
             With cboTnkFl
                 ' The item order P, C, K is relied on by index in SubModeKakutei,
-                ' bgWorkerHyoji_DoWork, SubRefresh_HanbTanka and the print screen setup.
+                ' SubRefresh_HanbTanka and the print screen setup.
                 ' Reordering these items changes which unit-price type is saved.
                 .Items.Clear()
 
@@ -1516,11 +1516,13 @@ Public Class FRM_M56_001
                                 GetCurrentMethod().ReflectedType.ToString() + vbCrLf + _
                                 System.Reflection.MethodInfo.GetCurrentMethod().Name
         Finally
-            ' This Finally block always re-enables the form and stops the progress display, even
-            ' on success. The caller's disabled state ends here, before the display worker starts.
-            Me.Enabled = True                                               'すべての入力機能解除
-            Me.Cursor = Cursors.Default                                     'カーソル矢印に戻す
-            Ani_ProgressRev1.EndDsp()
+            ' This Finally block re-enables the form and stops the progress display only when the
+            ' check fails. On success the form stays disabled until the display worker completes.
+            If intRtn <> 0 Then
+                Me.Enabled = True                                               'すべての入力機能解除
+                Me.Cursor = Cursors.Default                                     'カーソル矢印に戻す
+                Ani_ProgressRev1.EndDsp()
+            End If
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "数量別売上単価登録", _
                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -1627,7 +1629,7 @@ Public Class FRM_M56_001
 
         Try
             With spdMeisai.ActiveSheet
-                For I = 0 To .RowCount - 1
+                For I = 0 To .RowCount - 2
                     WK_WriteData.Initialize()
                     ' Rows loaded from the database have no change flag, so CInt gives 0 and they
                     ' are skipped unless edited. SetLineBackColor stores the flag as the string
@@ -1914,9 +1916,9 @@ Public Class FRM_M56_001
             m_clsSurTnk.m_Joken.TokskCd = m_tokskCd
             m_clsSurTnk.m_Joken.NounyuCd = m_nounyuCd
             m_clsSurTnk.m_Joken.HinCd = m_hinCd
-            If cboTnkFl.SelectedIndex = 0 Then
+            If m_tankaFl = "P" Then
                 m_clsSurTnk.m_Joken.TankaFl = "P"
-            ElseIf cboTnkFl.SelectedIndex = 1 Then
+            ElseIf m_tankaFl = "C" Then
                 m_clsSurTnk.m_Joken.TankaFl = "C"
             Else
                 m_clsSurTnk.m_Joken.TankaFl = "K"
@@ -2152,6 +2154,8 @@ Public Class FRM_M56_001
             m_clsSurTnk.m_tokTKA_SYURUI = m_clsToksk.myData.TKA_SYURUI
             m_clsSurTnk.m_tokKNG_HSU_FL = m_clsToksk.myData.KNG_HSU_FL
 
+            Call SubRefresh_HanbTanka()                                 '販売単価
+
         Catch ex As Exception
             strErrMsg = ex.Message + vbCrLf + vbCrLf + System.Reflection.MethodInfo. _
                 GetCurrentMethod().ReflectedType.ToString() + vbCrLf + _
@@ -2162,6 +2166,10 @@ Public Class FRM_M56_001
                     MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         End Try
+    End Sub
+
+    Private Sub cboTnkFl_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboTnkFl.SelectedIndexChanged
+        Call SubRefresh_HanbTanka()
     End Sub
 
     Private Sub txtHinCd_SansyoSelected(ByRef sender As Object, ByVal Cd As String) Handles txtHinCd.SansyoSelected
@@ -2201,8 +2209,7 @@ Public Class FRM_M56_001
             End If
 
             lblTaniNm.Text = m_hinInfo.TANI_NM                          '単位
-            ' The standard price is refreshed only from product validation, after the tax rate has
-            ' been read.
+            ' The standard price is refreshed here after the tax rate has been read.
             Call SubRefresh_HanbTanka()                                 '販売単価
 
         Catch ex As Exception
