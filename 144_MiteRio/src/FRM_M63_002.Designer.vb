@@ -201,7 +201,7 @@ Partial Class FRM_M63_002
         Me.txtSeqskCdTo.orgNeedValidCheck = True
         Me.txtSeqskCdTo.orgNeedZaikoYou = False
         Me.txtSeqskCdTo.orgSiyoFlg = FK02.FK02Siyokbn.SiyoAll
-        Me.txtSeqskCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Toksk
+        Me.txtSeqskCdTo.orgTargetMaster = MiteRio.Ctl_GcCdBox.CdBoxMstType.Seqsk
         Me.GcShortcut1.SetShortcuts(Me.txtSeqskCdTo, New GrapeCity.Win.Editors.ShortcutCollection(New System.Windows.Forms.Keys() {System.Windows.Forms.Keys.Enter, CType((System.Windows.Forms.Keys.Shift Or System.Windows.Forms.Keys.Enter), System.Windows.Forms.Keys)}, New Object() {CType(Me.GcShortcut1, Object), CType(Me.GcShortcut1, Object)}, New String() {"NextControl", "PreviousControl"}))
         Me.txtSeqskCdTo.Size = New System.Drawing.Size(128, 19)
         Me.txtSeqskCdTo.TabIndex = 1
