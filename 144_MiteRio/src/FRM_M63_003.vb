@@ -37,13 +37,15 @@ Public Class FRM_M63_003
             End If
 
             wRtn = Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "Keisiki", PW_Buff)
-            ' A failed read or any value other than 0-2 falls back to all balances. Setting a
+            ' A failed read or any value other than 0-3 falls back to all balances. Setting a
             ' radio fires CheckedChanged, which fills the ListView guide.
-            If wRtn = 0 And (PW_Buff = "0" Or PW_Buff = "1" Or PW_Buff = "2") Then
+            If wRtn = 0 And (PW_Buff = "0" Or PW_Buff = "1" Or PW_Buff = "2" Or PW_Buff = "3") Then
                 If PW_Buff = "0" Then
                     radZanAll.Checked = True
                 ElseIf PW_Buff = "1" Then
                     radZanKake.Checked = True
+                ElseIf PW_Buff = "3" Then
+                    radZanMae.Checked = True
                 Else
                     radZanSeiq.Checked = True
                 End If
@@ -72,11 +74,13 @@ Public Class FRM_M63_003
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "From2", "0")
         End If
 
-        ' Any state other than all or receivables is saved as 2.
+        ' Prepaid only is saved as 3, and any other state besides all or receivables as 2.
         If radZanAll.Checked = True Then
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Keisiki", "0")
         ElseIf radZanKake.Checked = True Then
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Keisiki", "1")
+        ElseIf radZanMae.Checked = True Then
+            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Keisiki", "3")
         Else
             Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Me.Name, "Keisiki", "2")
         End If
@@ -329,6 +333,11 @@ Public Class FRM_M63_003
                                 PO_ErrMsg = "売掛残高が数値ではありません"
                                 Exit Function
                             End If
+                            Dim tmp_type As Decimal = CDec(pw_str)
+                            If tmp_type < -99999999999D Or tmp_type > 99999999999D Then
+                                PO_ErrMsg = "売掛残高が" & CType(-99999999999D, String) & "～" & CType(99999999999D, String) & " の範囲外です"
+                                Exit Function
+                            End If
                         Case 3
                             '前受残高日
                             If pw_str <> "" Then
@@ -343,6 +352,11 @@ Public Class FRM_M63_003
                                 PO_ErrMsg = "前受残高が数値ではありません"
                                 Exit Function
                             End If
+                            Dim tmp_type As Decimal = CDec(pw_str)
+                            If tmp_type < -99999999999D Or tmp_type > 99999999999D Then
+                                PO_ErrMsg = "前受残高が" & CType(-99999999999D, String) & "～" & CType(99999999999D, String) & " の範囲外です"
+                                Exit Function
+                            End If
                         Case 5
                             '請求残高日
                             If pw_str <> "" Then
@@ -355,6 +369,11 @@ Public Class FRM_M63_003
                             '請求残高
                             If IsNumeric(pw_str) = False Then
                                 PO_ErrMsg = "請求残高が数値ではありません"
+                                Exit Function
+                            End If
+                            Dim tmp_type As Decimal = CDec(pw_str)
+                            If tmp_type < -99999999999D Or tmp_type > 99999999999D Then
+                                PO_ErrMsg = "請求残高が" & CType(-99999999999D, String) & "～" & CType(99999999999D, String) & " の範囲外です"
                                 Exit Function
                             End If
                     End Select
@@ -419,7 +438,7 @@ Public Class FRM_M63_003
         End Try
     End Function
 
-    Private Sub radZanBoth_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radZanAll.CheckedChanged, radZanKake.CheckedChanged, radZanSeiq.CheckedChanged
+    Private Sub radZanBoth_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles radZanAll.CheckedChanged, radZanKake.CheckedChanged, radZanSeiq.CheckedChanged, radZanMae.CheckedChanged
         Dim item As ListViewItem
 
         ' The guide is rebuilt from the current radio state on each change, which also removes the
