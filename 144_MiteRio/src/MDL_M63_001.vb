@@ -50,11 +50,13 @@ Module MDL_M63_001
             End If
 
             If m_updZanList Is Nothing Then
+                FK01.gcnnMain.Commit()
                 FncKousinZan = 0
                 Exit Function
             End If
 
             If m_updZanList.Count = 0 Then
+                FK01.gcnnMain.Commit()
                 FncKousinZan = 0
                 Exit Function
             End If
@@ -90,7 +92,7 @@ Module MDL_M63_001
             Dim sf As StackFrame = st.GetFrame(0)
             PO_ErrMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod().ReflectedType.ToString & vbCrLf & sf.GetMethod().Name
         Finally
-            ' Apart from the empty-list exits, 0 is set only after the commit, so rows written
+            ' 0 is set only after the commit, so rows written
             ' before a failure or cancel are undone.
             If FncKousinZan <> 0 Then
                 FK01.gcnnMain.RollBack()
