@@ -386,7 +386,7 @@ Public Class FRM_M64_003
                                     Case 5     '前払残高
                                         PO_ErrMsg = "前払残高が " & (-99999999999D).ToString("#,##0") & "～ " & (99999999999D).ToString("#,##0") & " の範囲外です"
                                     Case 7     '支払残高
-                                        PO_ErrMsg = "支払残高が " & (-99999999999D).ToString("#,##0") & "～ " & (99999999999D).ToString("#,##0") & " の範囲外です"""
+                                        PO_ErrMsg = "支払残高が " & (-99999999999D).ToString("#,##0") & "～ " & (99999999999D).ToString("#,##0") & " の範囲外です"
                                 End Select
                                 Exit Try
                             End If
