@@ -1267,7 +1267,7 @@ ExitX:
                     Select Case m_Joken.SubJokenSuii.SortType
                         Case SuiiSortType.Buka
                             sbSqlSelect.Append(" M.BUKA_CD AS BNR_CD, ")
-                            sbSqlSelect.Append(" BNR.BUKA_RM AS BNR_NM, ")
+                            sbSqlSelect.Append(" IsNull(BNR.BUKA_RM, '　') AS BNR_NM, ")
                         Case Else
                             sbSqlSelect.Append(" '' AS BNR_CD, ")
                             sbSqlSelect.Append("'' AS BNR_NM, ")
@@ -1375,7 +1375,7 @@ ExitX:
                     Select Case m_Joken.SubJokenSuii.SortType
                         Case SuiiSortType.ByBusiness
                             sbSqlSelect.Append(" M.JIGYOU_CD AS BNR_CD, ")
-                            sbSqlSelect.Append(" BNR.JIGYOU_RM AS BNR_NM, ")
+                            sbSqlSelect.Append(" IsNull(BNR.JIGYOU_RM, '　') AS BNR_NM, ")
                         Case Else
                             sbSqlSelect.Append(" '' AS BNR_CD, ")
                             sbSqlSelect.Append("'' AS BNR_NM, ")
