@@ -56,6 +56,7 @@ Public Class FRM_LU41_002
                 ' Any error during construction marks the form as aborted so the caller can tell
                 ' that the settings were not loaded.
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
+                AddHandler Me.Shown, Sub(s As Object, ev As EventArgs) Me.DialogResult = Windows.Forms.DialogResult.Abort
             End If
         End Try
     End Sub
