@@ -51,8 +51,7 @@ Partial Public Class TotalSummaryForm
             Dim xlsTmpFile As FileInfo
             xlsTmpFile = New FileInfo(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
 
-            Dim XlsPkg As ExcelPackage
-            XlsPkg = New ExcelPackage(xlsTmpFile)
+            Using XlsPkg As New ExcelPackage(xlsTmpFile)
             Dim iCntr As Integer
             iCntr = 1
             ' Deleting at iCntr shifts the later sheets down, so the index moves on only when a
@@ -283,6 +282,7 @@ Partial Public Class TotalSummaryForm
             COM08_OpenFile(PI_FileNm)
 
             wRtn = 0
+            End Using
 
         Catch ex As Exception
             ' The frame taken here is this method itself, so the message names this method rather
@@ -485,8 +485,7 @@ Partial Public Class TotalSummaryForm
             Dim xlsTmpFile As FileInfo
             xlsTmpFile = New FileInfo(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
 
-            Dim XlsPkg As ExcelPackage
-            XlsPkg = New ExcelPackage(xlsTmpFile)
+            Using XlsPkg As New ExcelPackage(xlsTmpFile)
             Dim iCntr As Integer
             iCntr = 1
             While iCntr <= XlsPkg.Workbook.Worksheets.Count
@@ -664,6 +663,7 @@ Partial Public Class TotalSummaryForm
 
             COM08_OpenFile(PI_FileNm)
             wRtn = 0
+            End Using
 
         Catch ex As Exception
             Dim st As StackTrace = New StackTrace
