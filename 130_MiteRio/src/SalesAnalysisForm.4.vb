@@ -503,7 +503,7 @@ Partial Public Class SalesAnalysisForm
 
             '名前を付けて保存ダイアログ
             Dim strExcelFullPath As String
-            Dim sfd As New SaveFileDialog()
+            Using sfd As New SaveFileDialog()
             ' The default file name depends on report type and aggregation target. It is also
             ' written to the operation log before the dialog opens, so cancelled exports are
             ' logged too.
@@ -575,6 +575,7 @@ Partial Public Class SalesAnalysisForm
 
             'ダイアログで指定されたファイルパス
             strExcelFullPath = sfd.FileName
+            End Using
             ' The chosen path is saved before the old file is deleted or the workbook is built, so
             ' it is remembered even if the export fails.
             Com05.Com05_IniSet(FncKyo.gstrMyPgIniFullPath, Me.Name, "XlsPath", strExcelFullPath)
