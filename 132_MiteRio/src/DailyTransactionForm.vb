@@ -1189,15 +1189,17 @@ Public Class DailyTransactionForm
 
             Dim vbView As FRM_COM01_Preview = New FRM_COM01_Preview(C_GAMEN_NAME, gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, rtn_wk)
 
-            vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            If chkPreview.Checked Then
-                vbView.ShowDialog(Me)
-            Else
-                vbView.PrintDirect()
-            End If
-
-            vbView.Dispose()
-            vbView = Nothing
+            Try
+                vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                If chkPreview.Checked Then
+                    vbView.ShowDialog(Me)
+                Else
+                    vbView.PrintDirect()
+                End If
+            Finally
+                vbView.Dispose()
+                vbView = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
