@@ -172,6 +172,17 @@ Public Class LU41Tests
     End Sub
 
     <Fact>
+    Public Sub Search_Trend_ByRep_ShowsACustomerWithoutRep()
+        Using f As New SalesAnalysisForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboSort").SelectedIndex = 2     '得意先担当者・得意先コード順（ZTA41 に担当者は無い）
+            Assert.Empty(SearchTrend(f))
+            Assert.True(Ctl(Of FpSpread)(f, "spdMain").Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub F10_Trend_WritesTheMonthlySalesIntoTheBook()
         Using f As New SalesAnalysisForm()
             Assert.Empty(SearchTrend(f))
