@@ -386,25 +386,21 @@ Partial Public Class CreditControlTableForm
             Me.Cursor = Cursors.WaitCursor
 
             FK01.FK01_FncToTopGamen(Me.Handle, "")
-            Dim prev As New FRM_COM01_Preview( _
-                                    MyPrintInfo.Rows(noMeisaiPtn).Item("ViewCaption").ToString, _
-                                    MyPrintInfo.Rows(noMeisaiPtn).Item("ViewSaveName").ToString, _
-                                    MyPrintInfo.Rows(noMeisaiPtn).Item("PrintNm").ToString)
-            prev.SetDocument(XlsxReport1.GetDocument("与信管理表"))
+            Using prev As New FRM_COM01_Preview( _
+                                        MyPrintInfo.Rows(noMeisaiPtn).Item("ViewCaption").ToString, _
+                                        MyPrintInfo.Rows(noMeisaiPtn).Item("ViewSaveName").ToString, _
+                                        MyPrintInfo.Rows(noMeisaiPtn).Item("PrintNm").ToString)
+                prev.SetDocument(XlsxReport1.GetDocument("与信管理表"))
 
-            'PREVIEW画面表示ﾌﾗｸﾞで表示/直接印刷を切替
-            If chkPrintPrev.Checked = True Then
-                ' Preview runs even when no usable printer was found, because that check only
-                ' stops the job when preview is off.
-                prev.ShowDialog(Me)
-            Else
-                prev.PrintDirect()
-            End If
-
-            ' Dispose is called on both paths, since the preview and direct print branches both
-            ' end here.
-            prev.Dispose()
-            prev = Nothing
+                'PREVIEW画面表示ﾌﾗｸﾞで表示/直接印刷を切替
+                If chkPrintPrev.Checked = True Then
+                    ' Preview runs even when no usable printer was found, because that check only
+                    ' stops the job when preview is off.
+                    prev.ShowDialog(Me)
+                Else
+                    prev.PrintDirect()
+                End If
+            End Using
 
         Catch ex As Exception
 
