@@ -151,6 +151,7 @@ Partial Public Class CreditControlTableForm
             rtn = 0
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
+            PO_ErrMsg = ERROR_WLU_UPDATE_URI
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
         End Try
 
@@ -262,6 +263,7 @@ Partial Public Class CreditControlTableForm
             rtn = 0
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
+            PO_ErrMsg = ERROR_WLU_UPDATE_URI
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
         End Try
 
@@ -471,6 +473,7 @@ Partial Public Class CreditControlTableForm
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
+            PO_ErrMsg = ERROR_WLU_UPDATE_UKETE
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
         End Try
 
