@@ -557,6 +557,7 @@ Partial Public Class CreditControlTableForm
 
         Catch ex As System.Exception
 
+            PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_SITE
             'ExceptionエラーのMsgBox表示
             MDL_LU52_Main.SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, New System.Diagnostics.StackTrace().GetFrame(1))
 
