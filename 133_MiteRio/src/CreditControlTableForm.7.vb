@@ -182,6 +182,7 @@ Partial Public Class CreditControlTableForm
             End If
             Sbr_SQL.Length = 0
         Catch ex As Exception
+            PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_MAE
             Dim st As New StackTrace()
             ' Frame 1 is the caller of this method, and it is passed on for the exception message.
             Dim sf As StackFrame = st.GetFrame(1)
@@ -316,6 +317,7 @@ Partial Public Class CreditControlTableForm
             End If
             Sbr_SQL.Length = 0
         Catch ex As Exception
+            PO_ErrMsg = LU52_Const.ERROR_WLU_UPDATE_MAE
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(1)
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, sf)
@@ -581,6 +583,7 @@ Partial Public Class CreditControlTableForm
 
 
         Catch ex As Exception
+            PO_ErrMsg = LU52_Const.ERROR_WLU_GET
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(1)
 
