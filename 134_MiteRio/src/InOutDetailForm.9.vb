@@ -389,7 +389,7 @@ Partial Public Class InOutDetailForm
         typCol = Nothing
         With typCol
             .JpnColNm = "入庫_重量"
-            .SqlColNm = "(CASE B.DENKU_CD WHEN '710' THEN B.JUR WHEN '711' THEN B.JUR ELSE Null END) AS SUR_JUR "
+            .SqlColNm = "(CASE B.DENKU_CD WHEN '710' THEN B.JUR WHEN '711' THEN B.JUR ELSE Null END) AS JUR_NYU "
             .SaveColNm = "JUR_NYU"
             .XlsDataType = FK12.enmExpExcelFormat.xlGeneral
             .FormatStr = FK01.gstrFmtJurSyosuDisp
