@@ -7,6 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' 134 入出庫明細表（LZ01）：詳細設定（SearchConditionDialog）で LotNo を指定して OK、集計（F1）にその入出庫伝票だけが出る。
 ''' 画面は Main と同じく New InOutDetailForm で作って表示する（表示が要る：xvfb-run）。
+''' 総合計行の入庫重量も見る。
 ''' 伝区・商品・入出庫伝票はテスト用の会社 ZT34 に書き、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -62,6 +63,22 @@ Public Class LZ01Tests
             Dim texts = Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 0).Text).ToList()
             Assert.Contains("990101", texts)
             Assert.DoesNotContain("990102", texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Search_GrandTotalRow_AddsUpIncomingWeight()
+        '2伝票とも重量 2.5（伝区 710 は入庫・出庫の両方に出る）
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE D42_NYUSYU_BD SET JUR = 2.5 WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI)))
+        Using f As New InOutDetailForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Button)(f, "btnSearch").PerformClick()
+
+            '既定の条件は2行表示で総合計あり：最後の行が総合計の下段（入庫重量）
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim col As Integer = Enumerable.Range(0, sh.ColumnCount).First(Function(c) sh.ColumnHeader.Cells(1, c).Text = "入庫重量")
+            Assert.Equal(5D, CDec(sh.Cells(sh.RowCount - 1, col).Value))
         End Using
     End Sub
 End Class
