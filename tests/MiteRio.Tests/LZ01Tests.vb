@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' 134 入出庫明細表（LZ01）：詳細設定（SearchConditionDialog）で LotNo を指定して OK、集計（F1）にその入出庫伝票だけが出る。
 ''' 画面は Main と同じく New InOutDetailForm で作って表示する（表示が要る：xvfb-run）。
-''' 総合計行の入庫重量も見る。
+''' 総合計行の入庫重量と、詳細設定で上書き保存した重量の範囲が条件を選び直しても戻ることも見る。
 ''' 伝区・商品・入出庫伝票はテスト用の会社 ZT34 に書き、後で消す。
 ''' </summary>
 <Collection("FK01")>
@@ -79,6 +79,27 @@ Public Class LZ01Tests
             Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
             Dim col As Integer = Enumerable.Range(0, sh.ColumnCount).First(Function(c) sh.ColumnHeader.Cells(1, c).Text = "入庫重量")
             Assert.Equal(5D, CDec(sh.Cells(sh.RowCount - 1, col).Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveOverCondition_WeightRange_ComesBackWhenChosenAgain()
+        Using f As New InOutDetailForm()
+            f.Show()
+            Application.DoEvents()
+            '利用者の条件「Z重量条件」に重量 2～3 を上書き保存し、その条件を選び直す
+            Using d As New SearchConditionDialog("Z重量条件")
+                d.Show()
+                Application.DoEvents()
+                Ctl(Of TextBox)(d, "txtJurFr").Text = "2"
+                Ctl(Of TextBox)(d, "txtJurTo").Text = "3"
+                Ctl(Of Button)(d, "btnHozonUwagaki").PerformClick()
+            End Using
+            Invoke(f, "JokenSelectChanged", "Z重量条件")
+
+            Using d As New SearchConditionDialog("Z重量条件")
+                Assert.Equal({"2", "3"}, {Ctl(Of TextBox)(d, "txtJurFr").Text, Ctl(Of TextBox)(d, "txtJurTo").Text})
+            End Using
         End Using
     End Sub
 End Class
