@@ -42,6 +42,8 @@ Partial Public Class FRM_LZ11_001
             m_frmSyori = New FRM_COM09_001(w_Frm, True, {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
+            If m_mode = MyMode.Hyoji Then SubChangeMode(MyMode.Init)
+
             'データ取得処理
             If GetZanItiranData() < 0 Then
                 Exit Try
