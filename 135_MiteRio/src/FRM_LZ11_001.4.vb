@@ -58,7 +58,7 @@ Partial Public Class FRM_LZ11_001
 
             Dim lngLastData As Integer = -1
             For n As Integer = 0 To lngCtMax
-                GetZaikoGroup(n, drInfos)
+                If GetZaikoGroup(n, drInfos) < 0 Then Exit Try
                 If drInfos.Length <> 0 Then lngLastData = n
             Next
 
@@ -66,7 +66,7 @@ Partial Public Class FRM_LZ11_001
             For r As Integer = 0 To lngCtMax
 
                 'グループデータをキーにデータ取得
-                GetZaikoGroup(r, drInfos)
+                If GetZaikoGroup(r, drInfos) < 0 Then Exit Try
 
                 ' A group with no rows gets no sheet, no subtotal and no progress count, and
                 ' lngMkSheet does not advance.
