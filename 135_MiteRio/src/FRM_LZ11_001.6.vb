@@ -62,7 +62,7 @@ Partial Public Class FRM_LZ11_001
                 '明細
                 For j As Integer = 0 To ListMaxNo
                     'データテーブル(m_ds.Tables(j))から１レコードづつ取得
-                    GetZaikoGroup(j, drw)
+                    If GetZaikoGroup(j, drw) < 0 Then GoTo LABEL_PrintData_ExitTry
                     ' Every group after the first forces a new page at its first row. KaiPage
                     ' clears the flag when it breaks, so it fires only once per group.
                     If j <> 0 Then KaiPageFl = True
