@@ -97,6 +97,7 @@ Module MDL_LZ11_001
             HinBnrCd3 = ""
             HinBnrCd4 = ""
             HinBnrCd5 = ""
+            HinBnrCd6 = ""
             Jogai_ZanZero = False
             KaiPage_Souko = 0
             KaiPage_Hinbnr = 0
