@@ -355,6 +355,8 @@ Partial Public Class FRM_LZ16_001
             m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
+            If m_mode = MyMode.Hyoji Then SubChangeMode(MyMode.Init)
+
             If GetData() < 0 Then
                 Exit Try
             End If
@@ -730,10 +732,17 @@ Partial Public Class FRM_LZ16_001
             Else
                 grpCount = m_dsGroup.Tables(0).Rows.Count - 1
             End If
+            ' The company total goes on the sheet of the last group that has rows.
+            Dim lastRow As Integer = grpCount
+            Do While lastRow > 0
+                If GetZaikoGroup(lastRow, dr) < 0 Then Exit Try
+                If dr.Length <> 0 Then Exit Do
+                lastRow -= 1
+            Loop
             ' grpCount is 0 when ungrouped, so the loop still runs once for the company-wide
             ' sheet.
             For kRow As Integer = 0 To grpCount 'グループ化の行数分繰り返す
-                Call GetZaikoGroup(kRow, dr)
+                If GetZaikoGroup(kRow, dr) < 0 Then Exit Try
                 ' A group with no matching rows gets no sheet and no subtotal, but its warehouse
                 ' names still enter no sheet name.
                 If dr.Length <> 0 Then
@@ -824,9 +833,9 @@ Partial Public Class FRM_LZ16_001
                             ShoukeiCol = ShoukeiCol + 1
                         End If
 
-                        ' The company total goes only on the sheet of the last group, and only if
-                        ' that group has rows, since empty groups get no sheet at all.
-                        If kRow = grpCount Then
+                        ' The company total goes on the sheet of the last group with rows, since
+                        ' empty groups get no sheet at all.
+                        If kRow = lastRow Then
                             .AddRows(.RowCount, 1)
                             actRow = .RowCount - 1
                             .Cells(actRow, 0, actRow, 1).StyleName = C_STYLENAME_TEXT
@@ -994,14 +1003,17 @@ Partial Public Class FRM_LZ16_001
                 & ", 仕入先: " & txtSirskCdFr.Text & " ～ " & txtSirskCdTo.Text)
             Dim fcpr As New FRM_COM01_Preview(C_XLS_SHEET_NM, gstrMyTmpDirNm & "\予定在庫一覧表", NowPrinter)
             ' The document is the one PrintData just filled, taken by sheet name.
-            fcpr.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            If chkPreview.Checked = True Then
-                fcpr.ShowDialog(Me)
-            Else
-                Call fcpr.PrintDirect()
-            End If
-            fcpr.Dispose()
-            fcpr = Nothing
+            Try
+                fcpr.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                If chkPreview.Checked = True Then
+                    fcpr.ShowDialog(Me)
+                Else
+                    Call fcpr.PrintDirect()
+                End If
+            Finally
+                fcpr.Dispose()
+                fcpr = Nothing
+            End Try
             Exit Try
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -1184,7 +1196,7 @@ Partial Public Class FRM_LZ16_001
                     RowCount = m_dsGroup.Tables(0).Rows.Count - 1
                 End If
                 For kRow As Integer = 0 To RowCount 'グループ化の行数分繰り返す
-                    Call GetZaikoGroup(kRow, dr)
+                    If GetZaikoGroup(kRow, dr) < 0 Then Exit Try
                     ' The flag is set for every group after the first. It stays set across empty
                     ' groups until the next printed row uses it, so an empty group adds no blank
                     ' page.
@@ -1268,8 +1280,8 @@ Partial Public Class FRM_LZ16_001
                         End If
                     End If
 
-                    ' Unlike the on-screen grid, the printed company total is written after the
-                    ' last group even when that group has no rows.
+                    ' The printed company total is written after the last group even when that
+                    ' group has no rows.
                     If kRow = RowCount Then
                         Call PrintTotalLine(sKai, gstrKaiRyk, ColTitle)
                     End If
