@@ -1611,7 +1611,7 @@ EndProc:
                 For ii As Integer = 0 To iEnd
 
                     '集計テーブル内を検索
-                    GetZaikoGroup(ii, dr)
+                    If GetZaikoGroup(ii, dr) < 0 Then GoTo EndProc
                     '合計部分を表示
                     If ii <> 0 Then GrouTotal = True
                     If dr.Length <> 0 Then
@@ -2017,7 +2017,7 @@ EndProc:
                 wrCount = m_Design_StartRow + m_xlsOutRowCount
 
                 ' Total blocks are set in bold to stand apart from the detail rows.
-                .Pos(1, wrCount, m_Design_Cols + 1, wrCount + m_Design_Rows).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
+                .Pos(1, wrCount, m_Design_Cols + 1, wrCount + m_Design_Rows - 1).Attr.FontStyle = AdvanceSoftware.VBReport.FontStyle.Bold
 
                 If PrintKeisen() < 0 Then GoTo EndProc
 
