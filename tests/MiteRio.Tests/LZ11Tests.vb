@@ -87,6 +87,20 @@ Public Class LZ11Tests
     End Sub
 
     <Fact>
+    Public Sub Search_WeightPricedStock_IsValuedByItsWeight()
+        '重量単価（ZAI_TANKA_FL K）で在庫単価（TANA_HOU 3）50 の商品：在庫金額は残高重量 24 × 50 ＝ 1,200（残高数量 12 × 50 ではない）
+        For Each s As String In New String() {"UPDATE M52_HIN SET ZAI_TANKA_FL = 'K', TANA_HOU = 3, ZAIKO_JUR_TNK_NUKI = 50 WHERE KAISYA_CD = @kai AND HIN_CD = 'ZTH11'",
+                                              "UPDATE R31_SOUKO_HIN SET JUR = SUR * 2 WHERE KAISYA_CD = @kai AND SOUKO_CD = 'ZTW11'"}
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(s, 0, New SqlParameter("@kai", C_KAI)))
+        Next
+        Using f As FRM_LZ11_001 = Open("20261201")
+            Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Assert.Equal(New String() {"12", "24", "1,200"}, {sh.Cells(0, 18).Text.Trim, sh.Cells(0, 19).Text.Trim, sh.Cells(0, 20).Text.Trim})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub F11_WritesTheListIntoABook()
         Using f As FRM_LZ11_001 = Open("20261201")
             Assert.Empty(WithMessagesAndPreviews(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick()))
