@@ -87,6 +87,7 @@ Partial Public Class ProductionDetailForm
                 ErrMsg = "プログラムの起動に失敗しました。" & vbCrLf & ErrMsg
                 Return
             End If
+            ps.Dispose()
 
             '問い合わせ画面の起動待ち
             Dim intSleepCount As Integer = 0
