@@ -67,4 +67,28 @@ Public Class LZ62Tests
             Assert.DoesNotContain("990002", texts)
         End Using
     End Sub
+
+    ''' <summary>伝票No の範囲（DATA_NO とは別の DEN_NO）を指定して OK、集計（F1）にその生産伝票だけが出る</summary>
+    <Fact>
+    Public Sub Search_WithSlipNoRange_ListsOnlyThatSlip()
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE D61_PRD_HD SET DEN_NO = DATA_NO - 980000 WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI)))
+        Using f As New ProductionDetailForm()
+            f.Show()
+            Application.DoEvents()
+            Using d As New CompletedGoodsLotForm(Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text)
+                d.Show()
+                Application.DoEvents()
+                Ctl(Of Ctl_GcColorText)(d, "txtDenNoFr").Text = "10001"
+                Ctl(Of Ctl_GcColorText)(d, "txtDenNoTo").Text = "10001"
+                Ctl(Of Button)(d, "btnOk").PerformClick()
+                Assert.Equal(DialogResult.OK, d.DialogResult)
+            End Using
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(msgs) Application.DoEvents()))
+
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Dim texts = Enumerable.Range(0, sh.RowCount).Select(Function(r) sh.Cells(r, 0).Text.Trim()).ToList()
+            Assert.Contains("990001", texts)
+            Assert.DoesNotContain("990002", texts)
+        End Using
+    End Sub
 End Class
