@@ -421,7 +421,7 @@ Partial Public Class CustomerEntryForm
                 If radSimeTuki.Checked = True Then
                     '月締の場合
                     If (cboSimeYmd2.Text <> "0" And CInt(cboSimeYmd1.Text) >= CInt(cboSimeYmd2.Text)) _
-                        Or (cboSimeYmd3.Text <> "0" And CInt(cboSimeYmd2.Text) >= CInt(cboSimeYmd3.Text)) Then
+                        Or (cboSimeYmd3.Text <> "0" And Math.Max(CInt(cboSimeYmd1.Text), CInt(cboSimeYmd2.Text)) >= CInt(cboSimeYmd3.Text)) Then
 
                         ' "0" means closing date 2 or 3 is unused. For example, 10/20/0 and
                         ' 5/15/25 pass, while 20/20/0 and 10/25/20 fail. Non-numeric text makes
