@@ -117,4 +117,22 @@ Public Class M32Tests
             Assert.Equal({"mailto:order@z139.example.jp"}, Opened(Sub() Ctl(Of Button)(f, "btnMail").PerformClick()))
         End Using
     End Sub
+
+    ''' <summary>
+    ''' 締切形式（FRM_M32_003）で月締・締日1 を 20・締日2 を 0（使わない）・締日3 を 10 にして OK を押すと、締日の順序のエラーを出して閉じない
+    ''' </summary>
+    <Fact>
+    Public Sub SimeTypeDialog_Slot3BeforeSlot1_IsRejected()
+        Using f As New FRM_M32_003()
+            f.m_SIME_TYPE = FKDef.genmSimeType.Tuki
+            f.m_SIME_YMD1 = 20 : f.m_KAISYU_CD1 = "0001"
+            f.m_SIME_YMD2 = 0
+            f.m_SIME_YMD3 = 10 : f.m_KAISYU_CD3 = "0001"
+            f.Show()
+            Application.DoEvents()
+            Assert.Contains("締日は　締日1＜締日2＜締日3　でなければいけません",
+                            WithMessages(f, Sub() Invoke(f, "btnOk_Click", f, EventArgs.Empty), Sub(t) Application.DoEvents()))
+            Assert.NotEqual(DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
 End Class
