@@ -101,6 +101,30 @@ Public Class M42Tests
         Assert.Equal(1, CInt(r2("CNTER")))
     End Sub
 
+    ''' <summary>一覧で登録済みの仕入先の仕入先分類５のコードを入れると（分類１～４と同じく）そのセルに入り、名称が右の列に出る</summary>
+    <Fact>
+    Public Sub Itiran_SirskBnrCd5_IsEnteredInTheList()
+        FK01.gcnnMain.RunSql("INSERT INTO M41_SIRSK_BNR (KAISYA_CD, SIRSK_BNR_CD, SIRSK_BNR_KBN, SIRSK_BNR_NM, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, 'ZQ5', '5', 'ZQ分類5', 0, '9999', @d, @d)",
+                             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@d", Now))
+        FK01.gcnnMain.RunSql("INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIRSK_NM1, SIRSK_RM, SIHSK_CD, SIME_YMD1, KAISYU_CD1, SIYO_KBN, CNTER, INPMAN, TRK_YMD, MNT_YMD) VALUES (@kai, 'ZQ145', 'ZQ145 商事', 'ZQ145RM', 'ZQ145', 99, '0001', 1, 0, '9999', @d, @d)",
+                             0, New SqlParameter("@d", Now), New SqlParameter("@kai", C_KAI))
+        Using f As New FRM_M42_001()
+            f.Show()
+            Application.DoEvents()
+            Invoke(f, "ShowItiranPanel")
+            CallByName(Ctl(Of Control)(f, "radSearchCd"), "Checked", CallType.Let, True)
+            Ctl(Of Control)(f, "txtJoken").Text = "ZQ145"
+            Assert.Empty(ProgramTestBase.WithMessages(f, Sub() Invoke(f, "FncShowItiran"), Sub(texts) WaitIdle(f)))
+            Dim sv As FarPoint.Win.Spread.SheetView = Ctl(Of FarPoint.Win.Spread.FpSpread)(f, "spdMaster").ActiveSheet
+            Assert.Equal("ZQ145", sv.Cells(0, 2).Text)
+            Invoke(f, "ShowEditor", 0, 39)
+            Ctl(Of Control)(f, "txtItiranMstCd").Text = "ZQ5"
+            Invoke(f, "HideEditor", True)
+            Assert.Equal("ZQ5", sv.Cells(0, 39).Text)
+            Assert.Equal("ZQ分類5", sv.Cells(0, 40).Text)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' 印刷ダイアログ（FRM_M42_002）のプレビュー：ひな形 FkHb_ListFmtM42_仕入先登録.xlsx の仕入先リストに、範囲の仕入先が
     ''' 1 件 3 行ずつ並ぶ（ひな形が無い・マークが無いとメッセージが出る）。プレビューは開いたところで Excel に書き出して閉じる。
