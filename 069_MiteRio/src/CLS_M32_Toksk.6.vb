@@ -119,7 +119,7 @@ Partial Public Class CLS_M32_Toksk
                         '条件チェック　締日１＜締日２＜締日３"
                         '----------------------------------------
                         If ((PI_Struct.SIME_YMD2 <> 0) And (PI_Struct.SIME_YMD1 >= PI_Struct.SIME_YMD2)) Or
-                            ((PI_Struct.SIME_YMD3 <> 0) And (PI_Struct.SIME_YMD2 >= PI_Struct.SIME_YMD3)) Then
+                            ((PI_Struct.SIME_YMD3 <> 0) And (Math.Max(PI_Struct.SIME_YMD1, PI_Struct.SIME_YMD2) >= PI_Struct.SIME_YMD3)) Then
                             ' A zero day 2 or day 3 counts as unused and is not compared. For
                             ' example, 10/20/0 passes and 20/10/0 fails. Because 99 is the largest
                             ' allowed value, month-end sorts last: 15/99 passes.
