@@ -574,7 +574,7 @@ Partial Public Class CLS_M42_Sirsk
                         ' ends the sequence. For example, 10, 20, 99 passes, 10, 0, 0 passes, and
                         ' 20, 10, 0 fails. Because the days must rise strictly, 99 can only be the
                         ' last day used.
-                        If (PI_Struct.SIME_YMD2 <> 0 And PI_Struct.SIME_YMD1 >= PI_Struct.SIME_YMD2) Or (PI_Struct.SIME_YMD3 <> 0 And PI_Struct.SIME_YMD2 >= PI_Struct.SIME_YMD3) Then
+                        If (PI_Struct.SIME_YMD2 <> 0 And PI_Struct.SIME_YMD1 >= PI_Struct.SIME_YMD2) Or (PI_Struct.SIME_YMD3 <> 0 And Math.Max(PI_Struct.SIME_YMD1, PI_Struct.SIME_YMD2) >= PI_Struct.SIME_YMD3) Then
                             u = New MstDef.gtypMstErrCheck
                             u.SetValue("SIME_YMD1", "締日は　締日1＜締日2＜締日3　でなければいけません")
                             oBuf.Add(u)
