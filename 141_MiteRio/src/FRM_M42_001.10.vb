@@ -272,7 +272,7 @@ Partial Public Class FRM_M42_001
                     ' CInt even when a day is "0"; each must be numeric. "0" in day 2 or 3 skips
                     ' that comparison. Example: 10/20/31 passes; 20/10/0 fails because 20 >= 10.
                     If (cboSimeYmd2.Text <> "0" And CInt(cboSimeYmd1.Text) >= CInt(cboSimeYmd2.Text)) _
-                        Or (cboSimeYmd3.Text <> "0" And CInt(cboSimeYmd2.Text) >= CInt(cboSimeYmd3.Text)) Then
+                        Or (cboSimeYmd3.Text <> "0" And Math.Max(CInt(cboSimeYmd1.Text), CInt(cboSimeYmd2.Text)) >= CInt(cboSimeYmd3.Text)) Then
                         strErrMsg = "締日は　締日1＜締日2＜締日3　でなければいけません"
                         Me.ActiveControl = cboSimeYmd1
                         Return retValue
