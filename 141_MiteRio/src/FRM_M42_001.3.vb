@@ -823,11 +823,11 @@ Partial Public Class FRM_M42_001
 
             Else
                 '編集権限なしの場合ロック-----------------------------------------------------------------------------------------------------------
-                Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
             End If
             ' 0 is returned only here. When the user lacks the add right for a new row or the edit
-            ' right for an existing one, the Else branch sets UnEditable_Skip from column 1
-            ' onward, so it also covers the delete check set above.
+            ' right for an existing one, the Else branch sets UnEditable_Skip from column 2
+            ' onward, so the delete check keeps the state set above.
             SetSpdCellLock = 0
 
         Catch ex As Exception
