@@ -317,10 +317,8 @@ Partial Public Class DirectDestinationForm
                                      SpdComm.genmCellState.UnEditable_Skip)
 
             Else
-                ' This range starts at column 1 and so overrides the delete setting above. Without
-                ' the add right for a new row, or the edit right for a saved row, the delete
-                ' checkbox is locked too.
-                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1,
+                ' This range starts at column 2, so the delete checkbox keeps the state set above.
+                SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1,
                                      SpdComm.genmCellState.UnEditable_Skip)
             End If
 
