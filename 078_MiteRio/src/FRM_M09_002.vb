@@ -122,7 +122,7 @@ Public Class FRM_M09_002
                 Call IO.File.Delete(wkFrm.m_FileName)
             Catch ex As Exception
                 wkErrMsg = "既存ファイルの削除に失敗しました" & vbCrLf & ex.Message
-                Exit Try
+                Return
             End Try
 
             If CType(sender, Control).Name = "btnExcel" Then
