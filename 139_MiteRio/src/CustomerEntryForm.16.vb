@@ -75,9 +75,7 @@ Partial Public Class CustomerEntryForm
                     cboItiranCombo.Items.RemoveAt(0)
                     cboItiranCombo.Items.Insert(0, New ListItem(New SubItem(CreateSimeTypeString(m_curRow), "",
                    ContentAlignment.MiddleLeft, False, True)))
-                    ' This tags the last item, not the newly inserted one at index 0; with a
-                    ' single item they are the same.
-                    cboItiranCombo.Items(cboItiranCombo.Items.Count - 1).Tag = "0"
+                    cboItiranCombo.Items(0).Tag = "0"
                     cboItiranCombo.SelectedIndex = 0
                     'メモリー上に格納
                     .Cells(m_curRow, 33).Text = cboItiranCombo.Text
