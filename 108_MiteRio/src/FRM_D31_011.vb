@@ -111,7 +111,7 @@ Public Class FRM_D31_011
                 e.Handled = True
                 ' The handler uses neither argument, so passing Nothing is allowed. KeyPreview
                 ' lets the form see F5 before the focused control does.
-                Call btnOk_Click(Nothing, Nothing)
+                If btnOk.Enabled Then Call btnOk_Click(Nothing, Nothing)
 
         End Select
     End Sub
