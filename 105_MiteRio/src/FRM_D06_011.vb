@@ -85,7 +85,7 @@ Public Class FRM_D06_011
             Case Keys.F5
                 e.Handled = True
                 ' The handler does not use sender or e, so passing Nothing is enough for F5.
-                btnOk_Click(Nothing, Nothing)
+                If btnOk.Enabled Then btnOk_Click(Nothing, Nothing)
         End Select
     End Sub
 
