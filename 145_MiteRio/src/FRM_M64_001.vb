@@ -771,7 +771,7 @@ Public Class FRM_M64_001
                 Case enmCol.SimeType      '締切形式
                     Me.lblSetumei.Text = "【締切形式】この仕入先に設定されている締切形式です"
 
-                Case enmCol.SimeBi_1, enmCol.SimeBi_2     '締日
+                Case enmCol.SimeBi_1, enmCol.SimeBi_2, enmCol.SimeBi_3     '締日
                     Me.lblSetumei.Text = "【締日】この仕入先に設定されている締日です"
 
                 Case Else
@@ -1144,7 +1144,7 @@ Public Class FRM_M64_001
                         Call HideEditor()
 
                         '編集後のセル番地の取得
-                        intR = Me.m_curRow : intC = enmCol.Cnter
+                        intR = Me.m_curRow : intC = enmCol.SimeBi_3
 
                         '編集後のセルへフォーカスセット
                         Call ShowEditor(intR, intC)
@@ -1219,7 +1219,7 @@ Public Class FRM_M64_001
             Me.spdMaster.ActiveSheet.RowCount = 0
 
             '一覧表示
-            Me.bgWorkerHyoji.RunWorkerAsync()
+            Me.bgWorkerHyoji.RunWorkerAsync(New Object() {Me.chkSirskNomi.Checked, Me.txtSihskCdFrom.Text, Me.txtSihskCdTo.Text})
 
             intRtn = 0
 
@@ -1260,13 +1260,15 @@ Public Class FRM_M64_001
 
             Dim intR As Integer = -255
 
-            If Me.chkSirskNomi.Checked = False Then
-                intR = MDL_M64_Main.m_clsSirsk.GetSihskZan(Me.txtSihskCdFrom.Text,
-                                                           Me.txtSihskCdTo.Text,
+            Dim args As Object() = DirectCast(e.Argument, Object())
+
+            If CBool(args(0)) = False Then
+                intR = MDL_M64_Main.m_clsSirsk.GetSihskZan(CStr(args(1)),
+                                                           CStr(args(2)),
                                                            CLS_M42_Sirsk.enmSirskType.OnlySihsk, strErrMsg)
             Else
-                intR = MDL_M64_Main.m_clsSirsk.GetSihskZan(Me.txtSihskCdFrom.Text,
-                                                           Me.txtSihskCdTo.Text,
+                intR = MDL_M64_Main.m_clsSirsk.GetSihskZan(CStr(args(1)),
+                                                           CStr(args(2)),
                                                            CLS_M42_Sirsk.enmSirskType.OnlySirsk, strErrMsg)
             End If
 
@@ -1283,7 +1285,7 @@ Public Class FRM_M64_001
                         & st.GetFrame(0).GetMethod().Name
         Finally
             If strErrMsg <> "" Then
-                MessageBox.Show(strErrMsg, "支払先残高登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(strErrMsg, "支払先残高登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
 
