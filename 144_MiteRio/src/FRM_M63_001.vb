@@ -1128,7 +1128,7 @@ Public Class FRM_M63_001
 
                             '最終の項目へ移動　
                             newRow = m_curRow
-                            newCol = enmCol.Cnter
+                            newCol = enmCol.SimeBi_3
 
                             'コントロールに表示
                             ShowEditor(newRow, newCol)
