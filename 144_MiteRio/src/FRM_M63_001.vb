@@ -1200,7 +1200,7 @@ Public Class FRM_M63_001
             'スプレッドをクリア
             spdMaster.ActiveSheet.RowCount = 0
 
-            bgWorkerHyoji.RunWorkerAsync()
+            bgWorkerHyoji.RunWorkerAsync(New Object() {chkTokskNomi.Checked, txtSeqskCdFrom.Text, txtSeqskCdTo.Text})
 
             intRtn = 0
 
@@ -1235,11 +1235,12 @@ Public Class FRM_M63_001
 
             ' Unchecked loads billing customers; checked loads customers that are not currently
             ' billing customers, as the check box text states.
-            If chkTokskNomi.Checked = False Then
-                intSQLRtn = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, _
+            Dim args As Object() = DirectCast(e.Argument, Object())
+            If CBool(args(0)) = False Then
+                intSQLRtn = m_clsToksk.GetSeqskZan(CStr(args(1)), CStr(args(2)), _
                                             CLS_M32_Toksk.enmTokskType.OnlySeqsk, strMsg)
             Else
-                intSQLRtn = m_clsToksk.GetSeqskZan(txtSeqskCdFrom.Text, txtSeqskCdTo.Text, _
+                intSQLRtn = m_clsToksk.GetSeqskZan(CStr(args(1)), CStr(args(2)), _
                                             CLS_M32_Toksk.enmTokskType.OnlyToksk, strMsg)
             End If
 
@@ -1258,8 +1259,8 @@ Public Class FRM_M63_001
 
             'エラーメッセージ
             If strMsg <> "" Then
-                MessageBox.Show(strMsg, "請求先残高登録", MessageBoxButtons.OK, _
-                                MessageBoxIcon.Warning)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(strMsg, "請求先残高登録", MessageBoxButtons.OK, _
+                                MessageBoxIcon.Warning)))
             End If
         End Try
     End Sub
