@@ -1275,7 +1275,7 @@ Public Class FRM_M56_001
                         e.Handled = True
                         HideEditor()
                         intRow = m_curRow
-                        intCol = spdMeisai.ActiveSheet.ColumnCount - 1
+                        intCol = enmCol.UriTnkKomi
                         ShowEditor(intRow, intCol)
                     End If
 
