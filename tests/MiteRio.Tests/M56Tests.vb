@@ -79,4 +79,25 @@ Public Class M56Tests
             Assert.Contains("商品を入力して下さい", msgs)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub F5_PriceOnlyInTheBlankRow_WritesNoTier()
+        Using f As New FRM_M56_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtTokskCd").Text = "ZQ56"
+            Ctl(Of Control)(f, "txtHinCd").Text = "ZQ56H"
+            CallByName(Ctl(Of Control)(f, "cboTnkFl"), "SelectedIndex", CallType.Let, 0)
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnKakutei").PerformClick(), Sub(texts) WaitIdle(f)))
+            ' 末尾の空行（新しい数量を入れる行）に税抜単価（列 3）だけ入れて登録（F5）
+            Invoke(f, "ShowEditor", Ctl(Of FpSpread)(f, "spdMeisai").ActiveSheet.RowCount - 1, 3)
+            Ctl(Of Ctl_GcColorNum)(f, "txtItiranNum").Value = 500D
+            Invoke(f, "CellUpdateFromEditor")
+            Assert.Empty(WithMessages(f, Sub() Invoke(f, "SubF5Syori"), Sub(texts) WaitIdle(f)))
+        End Using
+        ' 数量の無い空行は書かれない（数量 0 の段はできない）
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT TO_SUR FROM M56_T_N_HIN_SUR_TNK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZQ56' ORDER BY TO_SUR", ds, "M56", New SqlParameter("@kai", C_KAI))
+        Assert.Equal({"10", "100"}, ds.Tables("M56").Rows.Cast(Of DataRow).Select(Function(r) CDec(r("TO_SUR")).ToString("0")).ToArray)
+    End Sub
 End Class
