@@ -78,4 +78,29 @@ Public Class M63Tests
             Assert.Contains("請求先の範囲指定が不正です", msgs)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Import_AfterAFileWithNoRows_WritesTheNextFile()
+        ' 見出し行だけのファイル（0 行）を取り込んだあと、次のファイルの請求残高が書かれる
+        Dim files As String() = {IO.Path.GetTempFileName(), IO.Path.GetTempFileName()}
+        Dim sjis As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
+        IO.File.WriteAllText(files(0), "請求先コード" & vbTab & "請求残高日" & vbTab & "請求残高" & vbCrLf, sjis)
+        IO.File.WriteAllText(files(1), "ZQ63A" & vbTab & "20261130" & vbTab & "1234" & vbCrLf, sjis)
+        Using f As New FRM_M63_001()
+            For Each file As String In files
+                Using imp As New FRM_M63_003()
+                    imp.Show()
+                    Application.DoEvents()
+                    Ctl(Of Control)(imp, "txtFilePath").Text = file
+                    Ctl(Of CheckBox)(imp, "chkFrom2").Checked = (file = files(0))
+                    Ctl(Of RadioButton)(imp, "radZanSeiq").Checked = True
+                    WithMessages(imp, Sub() Invoke(imp, "btnOK_Click", Nothing, EventArgs.Empty), Sub(texts) Application.DoEvents())
+                End Using
+            Next
+        End Using
+        Array.ForEach(files, AddressOf IO.File.Delete)
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT ST_SEZN_KIN FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @kai AND SEQSK_CD = 'ZQ63A'", ds, "M63", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(1234D, CDec(ds.Tables("M63").Rows(0)("ST_SEZN_KIN")))
+    End Sub
 End Class
