@@ -616,8 +616,7 @@ Public Class SalesYearForm
 
                         e.Handled = True
                         newRow = m_curRow
-                        ' End targets the last enmCol column, Cnter.
-                        newCol = enmCol.Cnter
+                        newCol = enmCol.MonSimymd12
                         ShowEditor(newRow, newCol)
                     End If
             End Select
