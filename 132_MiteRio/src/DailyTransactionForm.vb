@@ -364,6 +364,7 @@ Public Class DailyTransactionForm
 
             '表示クリア
             ResultSpread.Visible = False
+            SubChangeMode(MyMode.Init)
 
             '入力チェック
             If FncErrCheck() < 0 Then Return
@@ -1188,15 +1189,17 @@ Public Class DailyTransactionForm
 
             Dim vbView As FRM_COM01_Preview = New FRM_COM01_Preview(C_GAMEN_NAME, gstrMyTmpDirNm & "\" & C_XLS_SHEET_NM, rtn_wk)
 
-            vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            If chkPreview.Checked Then
-                vbView.ShowDialog(Me)
-            Else
-                vbView.PrintDirect()
-            End If
-
-            vbView.Dispose()
-            vbView = Nothing
+            Try
+                vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                If chkPreview.Checked Then
+                    vbView.ShowDialog(Me)
+                Else
+                    vbView.PrintDirect()
+                End If
+            Finally
+                vbView.Dispose()
+                vbView = Nothing
+            End Try
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(0)
@@ -1253,10 +1256,12 @@ Public Class DailyTransactionForm
             'Excelファイル出力
             Dim vbView As New FRM_COM01_Preview(C_GAMEN_NAME, strSaveFileNm, "")
 
-            vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
-            vbView.ExcelOutDirect()
-
-            vbView.Dispose()
+            Try
+                vbView.SetDocument(XlsxReport1.GetDocument(C_XLS_SHEET_NM))
+                vbView.ExcelOutDirect()
+            Finally
+                vbView.Dispose()
+            End Try
 
             ' Opens the saved workbook with the program registered for .xlsx files.
             COM08_OpenFile(strSaveFileNm)

@@ -148,8 +148,10 @@ Partial Public Class CreditControlTableForm
             End If
 
             strSQL.Length = 0
+            rtn = 0
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
+            PO_ErrMsg = ERROR_WLU_UPDATE_URI
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
         End Try
 
@@ -258,8 +260,10 @@ Partial Public Class CreditControlTableForm
             End If
 
             strSQL.Length = 0
+            rtn = 0
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
+            PO_ErrMsg = ERROR_WLU_UPDATE_URI
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
         End Try
 
@@ -469,6 +473,7 @@ Partial Public Class CreditControlTableForm
 
         Catch ex As Exception
             Dim st As StackFrame = New StackTrace().GetFrame(1)
+            PO_ErrMsg = ERROR_WLU_UPDATE_UKETE
             SetExceptionMsg(ex, MessageBoxButtons.OK, MessageBoxIcon.Exclamation, st)
         End Try
 

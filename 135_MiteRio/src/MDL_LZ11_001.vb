@@ -97,6 +97,7 @@ Module MDL_LZ11_001
             HinBnrCd3 = ""
             HinBnrCd4 = ""
             HinBnrCd5 = ""
+            HinBnrCd6 = ""
             Jogai_ZanZero = False
             KaiPage_Souko = 0
             KaiPage_Hinbnr = 0
@@ -733,8 +734,8 @@ Proc_Exit:
         StrSQL.AppendLine("   WHEN 1 THEN SUM(ROUND(Z.JUR * Z.JUR_LAST_TNK,0)) ")
         StrSQL.AppendLine("   WHEN 12 THEN SUM(ROUND(Z.ZEIOFF,0)) ")
         StrSQL.AppendLine("   WHEN 21 THEN SUM(ROUND(Z.ZEIOFF,0)) ")
-        StrSQL.AppendLine("   WHEN 3 THEN SUM(ROUND(Z.SUR * Z.ZAIKO_JUR_TNK_NUKI ,0)) ")
-        StrSQL.AppendLine("   WHEN 13 THEN SUM(ROUND(Z.SUR * Z.MONTH_AVG_JUR_TNK,0)) ")
+        StrSQL.AppendLine("   WHEN 3 THEN SUM(ROUND(Z.JUR * Z.ZAIKO_JUR_TNK_NUKI ,0)) ")
+        StrSQL.AppendLine("   WHEN 13 THEN SUM(ROUND(Z.JUR * Z.MONTH_AVG_JUR_TNK,0)) ")
         StrSQL.AppendLine("   ELSE SUM(ROUND(Z.JUR * Z.HGEN_JUR_TNK_NUKI,0)) END ")
         StrSQL.AppendLine("  END AS ZAN_ZEIOFF ")
         StrSQL.AppendLine("  ")

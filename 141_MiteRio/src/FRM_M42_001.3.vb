@@ -785,9 +785,9 @@ Partial Public Class FRM_M42_001
                 Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, L_SPDPoint_Start, PI_LastRow, L_SPDPoint_Start, SpdComm.genmCellState.UnEditable_Skip)
                 L_SPDPoint_Start = 38
                 Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, L_SPDPoint_Start, PI_LastRow, L_SPDPoint_Start, SpdComm.genmCellState.UnEditable_Skip)
-                ' Column 39 is locked the same way as the columns around it. Column 40 is not
+                ' Column 40 is locked the same way as the columns around it. Column 39 is not
                 ' relocked here, so it stays editable from the broad unlock above.
-                L_SPDPoint_Start = 39
+                L_SPDPoint_Start = 40
                 Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, L_SPDPoint_Start, PI_LastRow, L_SPDPoint_Start, SpdComm.genmCellState.UnEditable_Skip)
 
 
@@ -823,11 +823,11 @@ Partial Public Class FRM_M42_001
 
             Else
                 '編集権限なしの場合ロック-----------------------------------------------------------------------------------------------------------
-                Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 1, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
+                Call SpdComm.SetCellState(spdMaster.ActiveSheet, PI_FirstRow, 2, PI_LastRow, spdMaster.ActiveSheet.ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
             End If
             ' 0 is returned only here. When the user lacks the add right for a new row or the edit
-            ' right for an existing one, the Else branch sets UnEditable_Skip from column 1
-            ' onward, so it also covers the delete check set above.
+            ' right for an existing one, the Else branch sets UnEditable_Skip from column 2
+            ' onward, so the delete check keeps the state set above.
             SetSpdCellLock = 0
 
         Catch ex As Exception
