@@ -504,77 +504,77 @@ Partial Public Class SalesAnalysisForm
             '名前を付けて保存ダイアログ
             Dim strExcelFullPath As String
             Using sfd As New SaveFileDialog()
-            ' The default file name depends on report type and aggregation target. It is also
-            ' written to the operation log before the dialog opens, so cancelled exports are
-            ' logged too.
-            If MDL_LU41_Main.m_Joken.ReportKind = ReportKindType.Juni Then
-                Select Case MDL_LU41_Main.m_Joken.Aggregation
-                    Case CriteriaModule.SyukeiTaisyo.Toksk
-                        sfd.FileName = "得意先別売上順位表"
-                    Case CriteriaModule.SyukeiTaisyo.Sequence
-                        sfd.FileName = "得意先(集計)別売上順位表"
-                    Case CriteriaModule.SyukeiTaisyo.Product
-                        sfd.FileName = "商品別売上順位表"
-                    Case CriteriaModule.SyukeiTaisyo.ProductCode
-                        sfd.FileName = "商品分類１別売上順位表"
-                    Case CriteriaModule.SyukeiTaisyo.Tanto
-                        sfd.FileName = "担当者別売上順位表"
-                    Case CriteriaModule.SyukeiTaisyo.Buka
-                        sfd.FileName = "部課別売上順位表"
-                    Case CriteriaModule.SyukeiTaisyo.Business
-                        sfd.FileName = "事業所別売上順位表"
-                End Select
-            Else
-                Select Case MDL_LU41_Main.m_Joken.Aggregation
-                    Case CriteriaModule.SyukeiTaisyo.Toksk
-                        sfd.FileName = "得意先別売上推移表"
-                    Case CriteriaModule.SyukeiTaisyo.Sequence
-                        sfd.FileName = "得意先(集計)別売上推移表"
-                    Case CriteriaModule.SyukeiTaisyo.Product
-                        sfd.FileName = "商品別売上推移表"
-                    Case CriteriaModule.SyukeiTaisyo.ProductCode
-                        sfd.FileName = "商品分類１別売上推移表"
-                    Case CriteriaModule.SyukeiTaisyo.Tanto
-                        sfd.FileName = "担当者別売上推移表"
-                    Case CriteriaModule.SyukeiTaisyo.Buka
-                        sfd.FileName = "部課別売上推移表"
-                    Case CriteriaModule.SyukeiTaisyo.Business
-                        sfd.FileName = "事業所別売上推移表"
-                End Select
-            End If
-            'ログ
-            FncKyo.FK01_WriteOpeLog("エクセル", _
-                                    sfd.FileName & _
-                                    ", 期間: " & Me.txtKikanFr.Text & " ～ " & Me.txtKikanTo.Text)
+                ' The default file name depends on report type and aggregation target. It is also
+                ' written to the operation log before the dialog opens, so cancelled exports are
+                ' logged too.
+                If MDL_LU41_Main.m_Joken.ReportKind = ReportKindType.Juni Then
+                    Select Case MDL_LU41_Main.m_Joken.Aggregation
+                        Case CriteriaModule.SyukeiTaisyo.Toksk
+                            sfd.FileName = "得意先別売上順位表"
+                        Case CriteriaModule.SyukeiTaisyo.Sequence
+                            sfd.FileName = "得意先(集計)別売上順位表"
+                        Case CriteriaModule.SyukeiTaisyo.Product
+                            sfd.FileName = "商品別売上順位表"
+                        Case CriteriaModule.SyukeiTaisyo.ProductCode
+                            sfd.FileName = "商品分類１別売上順位表"
+                        Case CriteriaModule.SyukeiTaisyo.Tanto
+                            sfd.FileName = "担当者別売上順位表"
+                        Case CriteriaModule.SyukeiTaisyo.Buka
+                            sfd.FileName = "部課別売上順位表"
+                        Case CriteriaModule.SyukeiTaisyo.Business
+                            sfd.FileName = "事業所別売上順位表"
+                    End Select
+                Else
+                    Select Case MDL_LU41_Main.m_Joken.Aggregation
+                        Case CriteriaModule.SyukeiTaisyo.Toksk
+                            sfd.FileName = "得意先別売上推移表"
+                        Case CriteriaModule.SyukeiTaisyo.Sequence
+                            sfd.FileName = "得意先(集計)別売上推移表"
+                        Case CriteriaModule.SyukeiTaisyo.Product
+                            sfd.FileName = "商品別売上推移表"
+                        Case CriteriaModule.SyukeiTaisyo.ProductCode
+                            sfd.FileName = "商品分類１別売上推移表"
+                        Case CriteriaModule.SyukeiTaisyo.Tanto
+                            sfd.FileName = "担当者別売上推移表"
+                        Case CriteriaModule.SyukeiTaisyo.Buka
+                            sfd.FileName = "部課別売上推移表"
+                        Case CriteriaModule.SyukeiTaisyo.Business
+                            sfd.FileName = "事業所別売上推移表"
+                    End Select
+                End If
+                'ログ
+                FncKyo.FK01_WriteOpeLog("エクセル", _
+                                        sfd.FileName & _
+                                        ", 期間: " & Me.txtKikanFr.Text & " ～ " & Me.txtKikanTo.Text)
 
-            Dim strIniPath As String = ""
-            Dim strIniDir As String = ""
-            Dim strIniFile As String = ""
+                Dim strIniPath As String = ""
+                Dim strIniDir As String = ""
+                Dim strIniFile As String = ""
 
-            ' The directory of the last saved path, kept under this form's name in the INI file,
-            ' becomes the start folder. The temp folder is used when the read fails, the value is
-            ' empty, or the path cannot be split.
-            If Com05.Com05_IniGet(FncKyo.gstrMyPgIniFullPath, Me.Name, "XlsPath", _
-                            strIniPath) = 0 And strIniPath <> "" Then
+                ' The directory of the last saved path, kept under this form's name in the INI file,
+                ' becomes the start folder. The temp folder is used when the read fails, the value is
+                ' empty, or the path cannot be split.
+                If Com05.Com05_IniGet(FncKyo.gstrMyPgIniFullPath, Me.Name, "XlsPath", _
+                                strIniPath) = 0 And strIniPath <> "" Then
 
-                If Com05.Com05_PathSeparate(strIniPath, strIniDir, strIniFile) < 0 Then
+                    If Com05.Com05_PathSeparate(strIniPath, strIniDir, strIniFile) < 0 Then
+                        strIniDir = FncKyo.gstrMyTmpDirNm
+                    End If
+                Else
                     strIniDir = FncKyo.gstrMyTmpDirNm
                 End If
-            Else
-                strIniDir = FncKyo.gstrMyTmpDirNm
-            End If
 
-            sfd.InitialDirectory = strIniDir
-            sfd.Filter = "エクセルファイル(*.xlsx)|*.xlsx|すべてのファイル(*.*)|*.*"
-            sfd.FilterIndex = 1
-            sfd.Title = "保存先のファイルを指定してください"
-            ' Cancel exits without a message. Finally still re-enables the form.
-            If sfd.ShowDialog() <> DialogResult.OK Then
-                Exit Sub
-            End If
+                sfd.InitialDirectory = strIniDir
+                sfd.Filter = "エクセルファイル(*.xlsx)|*.xlsx|すべてのファイル(*.*)|*.*"
+                sfd.FilterIndex = 1
+                sfd.Title = "保存先のファイルを指定してください"
+                ' Cancel exits without a message. Finally still re-enables the form.
+                If sfd.ShowDialog() <> DialogResult.OK Then
+                    Exit Sub
+                End If
 
-            'ダイアログで指定されたファイルパス
-            strExcelFullPath = sfd.FileName
+                'ダイアログで指定されたファイルパス
+                strExcelFullPath = sfd.FileName
             End Using
             ' The chosen path is saved before the old file is deleted or the workbook is built, so
             ' it is remembered even if the export fails.

@@ -608,33 +608,33 @@ Exit_Function:
 
             Using dlgFile As New SaveFileDialog
 
-            'ファイル名
-            dlgFile.FileName = txtJokenNm.Text
+                'ファイル名
+                dlgFile.FileName = txtJokenNm.Text
 
-            'ファイルの初期表示ディレクトリ
-            If DirectoryNameText.Text <> "" Then
-                ' An empty folder setting falls back to the desktop.
-                dlgFile.InitialDirectory = DirectoryNameText.Text
-            Else
-                dlgFile.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.Desktop
-            End If
+                'ファイルの初期表示ディレクトリ
+                If DirectoryNameText.Text <> "" Then
+                    ' An empty folder setting falls back to the desktop.
+                    dlgFile.InitialDirectory = DirectoryNameText.Text
+                Else
+                    dlgFile.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.Desktop
+                End If
 
-            'ファイルフィルタ 
-            dlgFile.Filter = "エクセルファイル(*.xlsx)|*.xlsx|すべてのファイル(*.*)|*.*"
+                'ファイルフィルタ 
+                dlgFile.Filter = "エクセルファイル(*.xlsx)|*.xlsx|すべてのファイル(*.*)|*.*"
 
-            'ファイルフィルタインデックス
-            dlgFile.FilterIndex = 1
+                'ファイルフィルタインデックス
+                dlgFile.FilterIndex = 1
 
-            'タイトル設定
-            dlgFile.Title = "保存先のファイルを指定してください"
+                'タイトル設定
+                dlgFile.Title = "保存先のファイルを指定してください"
 
-            '「ファイル名を指定してファイルを開く」ダイアログを表示する
-            If dlgFile.ShowDialog() <> Windows.Forms.DialogResult.OK Then
-                '選択されなかった場合は、終了
-                Exit Sub
-            End If
+                '「ファイル名を指定してファイルを開く」ダイアログを表示する
+                If dlgFile.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                    '選択されなかった場合は、終了
+                    Exit Sub
+                End If
 
-            m_joken.FilePath = dlgFile.FileName
+                m_joken.FilePath = dlgFile.FileName
             End Using
 
             '既存ファイルを削除 (ファイルロック等を避けるため)

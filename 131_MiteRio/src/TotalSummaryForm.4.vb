@@ -52,236 +52,236 @@ Partial Public Class TotalSummaryForm
             xlsTmpFile = New FileInfo(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
 
             Using XlsPkg As New ExcelPackage(xlsTmpFile)
-            Dim iCntr As Integer
-            iCntr = 1
-            ' Deleting at iCntr shifts the later sheets down, so the index moves on only when a
-            ' sheet is kept. Only the template sheet survives.
-            While iCntr <= XlsPkg.Workbook.Worksheets.Count
-                If XlsPkg.Workbook.Worksheets(iCntr).Name <> "LU42_GOKEI_FMT" Then
-                    XlsPkg.Workbook.Worksheets.Delete(iCntr)
-                Else
-                    iCntr = iCntr + 1
-                End If
-            End While
+                Dim iCntr As Integer
+                iCntr = 1
+                ' Deleting at iCntr shifts the later sheets down, so the index moves on only when a
+                ' sheet is kept. Only the template sheet survives.
+                While iCntr <= XlsPkg.Workbook.Worksheets.Count
+                    If XlsPkg.Workbook.Worksheets(iCntr).Name <> "LU42_GOKEI_FMT" Then
+                        XlsPkg.Workbook.Worksheets.Delete(iCntr)
+                    Else
+                        iCntr = iCntr + 1
+                    End If
+                End While
 
-            ' The template stays in the workbook so every group can copy a fresh sheet from it.
-            ' The copy is named "sheet1" until its first data row renames it.
-            XlsPkg.Workbook.Worksheets.Copy( _
-                                            "LU42_GOKEI_FMT", _
-                                            "sheet1" _
-                                        )
-            sheet = XlsPkg.Workbook.Worksheets("sheet1")
+                ' The template stays in the workbook so every group can copy a fresh sheet from it.
+                ' The copy is named "sheet1" until its first data row renames it.
+                XlsPkg.Workbook.Worksheets.Copy( _
+                                                "LU42_GOKEI_FMT", _
+                                                "sheet1" _
+                                            )
+                sheet = XlsPkg.Workbook.Worksheets("sheet1")
 
-            ' Excelの指定シートへの書き込み行
-            iExcelRow = 4
+                ' Excelの指定シートへの書き込み行
+                iExcelRow = 4
 
-            Dim wdr As System.Data.DataRow
-            Dim wdr_p As System.Data.DataRow
+                Dim wdr As System.Data.DataRow
+                Dim wdr_p As System.Data.DataRow
 
-            For i As Integer = 0 To PI_ds.Tables(0).Rows.Count - 1
+                For i As Integer = 0 To PI_ds.Tables(0).Rows.Count - 1
 
-                wdr = PI_ds.Tables(0).Rows(i)
-                wdr_p = Nothing
-
-                If i <> 0 Then
-                    wdr_p = PI_ds.Tables(0).Rows(i - 1)
-                End If
-
-                ' With one sheet per first code, a change in SYUKEI_CD1 finishes the current sheet
-                ' and starts another. Rows must arrive sorted by SYUKEI_CD1, or one code will
-                ' produce several sheets.
-                If m_joken.KaiSheetOn AndAlso
-                   wdr_p IsNot Nothing AndAlso
-                   CStr(wdr_p("SYUKEI_CD1")).Trim <> CStr(wdr("SYUKEI_CD1")).Trim Then
-
-                    ' EXCEL_MAXROW and EXCEL_MAXCOL hold one past the last written row and column.
-                    ' This turns them into the last ones.
-                    EXCEL_MAXROW = EXCEL_MAXROW - 1
-                    EXCEL_MAXCOL = EXCEL_MAXCOL - 1
-
-                    With sheet.Cells(4, 2, EXCEL_MAXROW, EXCEL_MAXCOL) '枠線の指定
-                        .Style.Border.Bottom.Style = ExcelBorderStyle.Thin
-                        .Style.Border.Left.Style = ExcelBorderStyle.Thin
-                        .Style.Border.Right.Style = ExcelBorderStyle.Thin
-                    End With
-
-                    For j As Integer = 3 To EXCEL_MAXCOL
-                        sheet.Column(j).AutoFit()
-                    Next j
-
-                    '一番上のカーソルを合わせる
-                    sheet.View.ActiveCell = "A1"
-
-                    ' The name "sheet1" is free again only because the previous sheet was renamed
-                    ' when its first row was written.
-                    XlsPkg.Workbook.Worksheets.Copy( _
-                                                    "LU42_GOKEI_FMT", _
-                                                    "sheet1" _
-                                                    )
-
-                    sheet = XlsPkg.Workbook.Worksheets("sheet1")
-
-                    iExcelRow = 4
-
-                    ' Clearing the previous row makes the first row on the new sheet print every
-                    ' code and name.
+                    wdr = PI_ds.Tables(0).Rows(i)
                     wdr_p = Nothing
 
-                End If
+                    If i <> 0 Then
+                        wdr_p = PI_ds.Tables(0).Rows(i - 1)
+                    End If
+
+                    ' With one sheet per first code, a change in SYUKEI_CD1 finishes the current sheet
+                    ' and starts another. Rows must arrive sorted by SYUKEI_CD1, or one code will
+                    ' produce several sheets.
+                    If m_joken.KaiSheetOn AndAlso
+                       wdr_p IsNot Nothing AndAlso
+                       CStr(wdr_p("SYUKEI_CD1")).Trim <> CStr(wdr("SYUKEI_CD1")).Trim Then
+
+                        ' EXCEL_MAXROW and EXCEL_MAXCOL hold one past the last written row and column.
+                        ' This turns them into the last ones.
+                        EXCEL_MAXROW = EXCEL_MAXROW - 1
+                        EXCEL_MAXCOL = EXCEL_MAXCOL - 1
+
+                        With sheet.Cells(4, 2, EXCEL_MAXROW, EXCEL_MAXCOL) '枠線の指定
+                            .Style.Border.Bottom.Style = ExcelBorderStyle.Thin
+                            .Style.Border.Left.Style = ExcelBorderStyle.Thin
+                            .Style.Border.Right.Style = ExcelBorderStyle.Thin
+                        End With
+
+                        For j As Integer = 3 To EXCEL_MAXCOL
+                            sheet.Column(j).AutoFit()
+                        Next j
+
+                        '一番上のカーソルを合わせる
+                        sheet.View.ActiveCell = "A1"
+
+                        ' The name "sheet1" is free again only because the previous sheet was renamed
+                        ' when its first row was written.
+                        XlsPkg.Workbook.Worksheets.Copy( _
+                                                        "LU42_GOKEI_FMT", _
+                                                        "sheet1" _
+                                                        )
+
+                        sheet = XlsPkg.Workbook.Worksheets("sheet1")
+
+                        iExcelRow = 4
+
+                        ' Clearing the previous row makes the first row on the new sheet print every
+                        ' code and name.
+                        wdr_p = Nothing
+
+                    End If
 
 
-                ' Row 4 is the first data row of a sheet, so the sheet is named and its header
-                ' written here.
-                If iExcelRow = 4 Then
+                    ' Row 4 is the first data row of a sheet, so the sheet is named and its header
+                    ' written here.
+                    If iExcelRow = 4 Then
 
-                    If m_joken.KaiSheetOn Then
-                        ' A blank code gets a fixed name, because a worksheet name cannot be
-                        ' empty.
-                        If CStr(wdr("SYUKEI_CD1")).Trim = "" Then
-                            sheet.Name = "（ｺｰﾄﾞなし）"
+                        If m_joken.KaiSheetOn Then
+                            ' A blank code gets a fixed name, because a worksheet name cannot be
+                            ' empty.
+                            If CStr(wdr("SYUKEI_CD1")).Trim = "" Then
+                                sheet.Name = "（ｺｰﾄﾞなし）"
+                            Else
+                                sheet.Name = CStr(wdr("SYUKEI_CD1")).Trim
+                            End If
                         Else
-                            sheet.Name = CStr(wdr("SYUKEI_CD1")).Trim
+                            sheet.Name = txtJokenNm.Text
                         End If
-                    Else
-                        sheet.Name = txtJokenNm.Text
+
+                        '------------------------------------------------------
+                        '  Excelタイトル行の設定
+                        '------------------------------------------------------
+                        If SetExcelTitleLine_Gokei( _
+                                    sheet, _
+                                    PO_ErrMsg _
+                        ) < 0 Then
+                            Return wRtn
+                        End If
+                        '------------------------------------------------------
+
                     End If
 
+
+
                     '------------------------------------------------------
-                    '  Excelタイトル行の設定
-                    '------------------------------------------------------
-                    If SetExcelTitleLine_Gokei( _
-                                sheet, _
-                                PO_ErrMsg _
-                    ) < 0 Then
-                        Return wRtn
-                    End If
+                    '  Excelデータ行の設定
                     '------------------------------------------------------
 
-                End If
 
+                    '集計コード・名称の出力 レフトから出力 左端列番号
+                    iExcelCol = 2
 
+                    ' The key grows with each level, so the key at level j holds codes 1 to j. Equal
+                    ' keys blank out repeated codes. For example, a previous row A,B followed by A,C
+                    ' leaves level 1 blank and writes C at level 2.
+                    Dim preSyuCd As String = ""
+                    Dim nowSyuCd As String = ""
 
-                '------------------------------------------------------
-                '  Excelデータ行の設定
-                '------------------------------------------------------
+                    For j As Integer = 0 To 3
 
+                        ' A level with no title gets no column. This has to match the column layout in
+                        ' SetExcelTitleLine_Gokei.
+                        If m_joken.SyukeiCdStr(j).Trim <> "" Then
+                            If wdr_p IsNot Nothing Then
 
-                '集計コード・名称の出力 レフトから出力 左端列番号
-                iExcelCol = 2
-
-                ' The key grows with each level, so the key at level j holds codes 1 to j. Equal
-                ' keys blank out repeated codes. For example, a previous row A,B followed by A,C
-                ' leaves level 1 blank and writes C at level 2.
-                Dim preSyuCd As String = ""
-                Dim nowSyuCd As String = ""
-
-                For j As Integer = 0 To 3
-
-                    ' A level with no title gets no column. This has to match the column layout in
-                    ' SetExcelTitleLine_Gokei.
-                    If m_joken.SyukeiCdStr(j).Trim <> "" Then
-                        If wdr_p IsNot Nothing Then
+                                For n As Integer = 0 To j
+                                    preSyuCd = preSyuCd & CStr(wdr_p("SYUKEI_CD" & n + 1)).Trim & "　"
+                                Next
+                            End If
 
                             For n As Integer = 0 To j
-                                preSyuCd = preSyuCd & CStr(wdr_p("SYUKEI_CD" & n + 1)).Trim & "　"
+                                nowSyuCd = nowSyuCd & CStr(wdr("SYUKEI_CD" & n + 1)).Trim & "　"
                             Next
-                        End If
 
-                        For n As Integer = 0 To j
-                            nowSyuCd = nowSyuCd & CStr(wdr("SYUKEI_CD" & n + 1)).Trim & "　"
-                        Next
+                            If m_joken.SyukeiCdFmt(j) = enmCdFormat.Normal Then
+                                If m_joken.CodeOn(j) Then
 
-                        If m_joken.SyukeiCdFmt(j) = enmCdFormat.Normal Then
-                            If m_joken.CodeOn(j) Then
+                                    If preSyuCd.Trim <> nowSyuCd.Trim Then
+                                        sheet.Cells(iExcelRow, iExcelCol).Value = CStr(wdr("SYUKEI_CD" & j + 1)).Trim
+                                    Else
+                                        sheet.Cells(iExcelRow, iExcelCol).Value = ""
+                                    End If
+
+                                    iExcelCol = iExcelCol + 1
+                                End If
 
                                 If preSyuCd.Trim <> nowSyuCd.Trim Then
-                                    sheet.Cells(iExcelRow, iExcelCol).Value = CStr(wdr("SYUKEI_CD" & j + 1)).Trim
+                                    sheet.Cells(iExcelRow, iExcelCol).Value = CStr(wdr("SYUKEI_NM" & j + 1)).Trim
                                 Else
                                     sheet.Cells(iExcelRow, iExcelCol).Value = ""
                                 End If
-
-                                iExcelCol = iExcelCol + 1
-                            End If
-
-                            If preSyuCd.Trim <> nowSyuCd.Trim Then
-                                sheet.Cells(iExcelRow, iExcelCol).Value = CStr(wdr("SYUKEI_NM" & j + 1)).Trim
                             Else
-                                sheet.Cells(iExcelRow, iExcelCol).Value = ""
+                                If preSyuCd.Trim <> nowSyuCd.Trim Then
+                                    ' This column is written untrimmed, unlike the enmCdFormat.Normal branch.
+                                    sheet.Cells(iExcelRow, iExcelCol).Value = CStr(wdr("SYUKEI_CD" & j + 1))
+                                Else
+                                    sheet.Cells(iExcelRow, iExcelCol).Value = ""
+                                End If
                             End If
-                        Else
-                            If preSyuCd.Trim <> nowSyuCd.Trim Then
-                                ' This column is written untrimmed, unlike the enmCdFormat.Normal branch.
-                                sheet.Cells(iExcelRow, iExcelCol).Value = CStr(wdr("SYUKEI_CD" & j + 1))
-                            Else
-                                sheet.Cells(iExcelRow, iExcelCol).Value = ""
-                            End If
+                            iExcelCol = iExcelCol + 1
+
                         End If
+                    Next
+
+                    Dim wItemNm As String = ""
+                    Dim wKeta As String = ""
+
+                    '項目を出力（数値フォーマットあり）
+                    For k As Integer = 0 To m_joken.OutputItem.Count - 1
+                        wItemNm = m_joken.OutputItem(k)
+                        wKeta = m_joken.OutputItemKeta(k)
+                        SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CType(wdr(wItemNm), Decimal), wKeta, sheet)
                         iExcelCol = iExcelCol + 1
+                        ' This ends up one past the last item column, which is the shape the border
+                        ' code expects.
+                        EXCEL_MAXCOL = iExcelCol
 
+                    Next
+                    '------------------------------------------------------
+
+                    iExcelRow = iExcelRow + 1
+                    EXCEL_MAXROW = iExcelRow
+
+                    '------------------------------------------------------
+                    '  進捗表示
+                    '------------------------------------------------------
+                    m_frmSyori.CountUp(2)
+                    ' DoEvents lets a click on Cancel be processed between rows. Cancelling returns
+                    ' before anything is saved.
+                    System.Windows.Forms.Application.DoEvents()
+
+                    '処理が中止された場合
+                    If m_frmSyori.CancelClicked = True Then
+                        PO_ErrMsg = "処理を中止しました。"
+
+                        Return wRtn
                     End If
-                Next
 
-                Dim wItemNm As String = ""
-                Dim wKeta As String = ""
-
-                '項目を出力（数値フォーマットあり）
-                For k As Integer = 0 To m_joken.OutputItem.Count - 1
-                    wItemNm = m_joken.OutputItem(k)
-                    wKeta = m_joken.OutputItemKeta(k)
-                    SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CType(wdr(wItemNm), Decimal), wKeta, sheet)
-                    iExcelCol = iExcelCol + 1
-                    ' This ends up one past the last item column, which is the shape the border
-                    ' code expects.
-                    EXCEL_MAXCOL = iExcelCol
 
                 Next
-                '------------------------------------------------------
+                EXCEL_MAXROW = EXCEL_MAXROW - 1
+                EXCEL_MAXCOL = EXCEL_MAXCOL - 1
 
-                iExcelRow = iExcelRow + 1
-                EXCEL_MAXROW = iExcelRow
+                With sheet.Cells(4, 2, EXCEL_MAXROW, EXCEL_MAXCOL) '枠線の指定
+                    .Style.Border.Bottom.Style = ExcelBorderStyle.Thin
+                    .Style.Border.Left.Style = ExcelBorderStyle.Thin
+                    .Style.Border.Right.Style = ExcelBorderStyle.Thin
+                End With
 
-                '------------------------------------------------------
-                '  進捗表示
-                '------------------------------------------------------
-                m_frmSyori.CountUp(2)
-                ' DoEvents lets a click on Cancel be processed between rows. Cancelling returns
-                ' before anything is saved.
-                System.Windows.Forms.Application.DoEvents()
+                ' Autofit starts at column 3, so column 2 keeps the width set in the template.
+                For j As Integer = 3 To EXCEL_MAXCOL
+                    sheet.Column(j).AutoFit()
+                Next j
 
-                '処理が中止された場合
-                If m_frmSyori.CancelClicked = True Then
-                    PO_ErrMsg = "処理を中止しました。"
+                '一番上のカーソルを合わせる
+                sheet.View.ActiveCell = "A1"
 
-                    Return wRtn
-                End If
+                ' The template sheet is removed before saving, so only output sheets remain.
+                XlsPkg.Workbook.Worksheets.Delete("LU42_GOKEI_FMT")
+                XlsPkg.SaveAs(New FileInfo(PI_FileNm))
 
+                ' This opens the saved file in whatever application is associated with .xlsx.
+                COM08_OpenFile(PI_FileNm)
 
-            Next
-            EXCEL_MAXROW = EXCEL_MAXROW - 1
-            EXCEL_MAXCOL = EXCEL_MAXCOL - 1
-
-            With sheet.Cells(4, 2, EXCEL_MAXROW, EXCEL_MAXCOL) '枠線の指定
-                .Style.Border.Bottom.Style = ExcelBorderStyle.Thin
-                .Style.Border.Left.Style = ExcelBorderStyle.Thin
-                .Style.Border.Right.Style = ExcelBorderStyle.Thin
-            End With
-
-            ' Autofit starts at column 3, so column 2 keeps the width set in the template.
-            For j As Integer = 3 To EXCEL_MAXCOL
-                sheet.Column(j).AutoFit()
-            Next j
-
-            '一番上のカーソルを合わせる
-            sheet.View.ActiveCell = "A1"
-
-            ' The template sheet is removed before saving, so only output sheets remain.
-            XlsPkg.Workbook.Worksheets.Delete("LU42_GOKEI_FMT")
-            XlsPkg.SaveAs(New FileInfo(PI_FileNm))
-
-            ' This opens the saved file in whatever application is associated with .xlsx.
-            COM08_OpenFile(PI_FileNm)
-
-            wRtn = 0
+                wRtn = 0
             End Using
 
         Catch ex As Exception
@@ -486,183 +486,183 @@ Partial Public Class TotalSummaryForm
             xlsTmpFile = New FileInfo(FK01.gstrXlsDirNm & "\" & m_ExcelTemplateNm)
 
             Using XlsPkg As New ExcelPackage(xlsTmpFile)
-            Dim iCntr As Integer
-            iCntr = 1
-            While iCntr <= XlsPkg.Workbook.Worksheets.Count
-                If XlsPkg.Workbook.Worksheets(iCntr).Name <> "LU42_CROSS_FMT" Then
-                    XlsPkg.Workbook.Worksheets.Delete(iCntr)
-                Else
-                    iCntr = iCntr + 1
+                Dim iCntr As Integer
+                iCntr = 1
+                While iCntr <= XlsPkg.Workbook.Worksheets.Count
+                    If XlsPkg.Workbook.Worksheets(iCntr).Name <> "LU42_CROSS_FMT" Then
+                        XlsPkg.Workbook.Worksheets.Delete(iCntr)
+                    Else
+                        iCntr = iCntr + 1
+                    End If
+                End While
+
+                ' The cross table is written straight onto the template sheet. That sheet is saved as
+                ' the output, so it is not deleted.
+                sheet = XlsPkg.Workbook.Worksheets("LU42_CROSS_FMT")
+
+                ' Header columns come from syu2_Kei, but the values below come from each group's
+                ' Meisai rows by position. They line up only if every group has one Meisai row per
+                ' entry, in the header's order.
+                If SetExcelTitleLine_Cross(wTbl_syu2, sheet, PO_ErrMsg) < 0 Then
+                    Return wRtn
                 End If
-            End While
-
-            ' The cross table is written straight onto the template sheet. That sheet is saved as
-            ' the output, so it is not deleted.
-            sheet = XlsPkg.Workbook.Worksheets("LU42_CROSS_FMT")
-
-            ' Header columns come from syu2_Kei, but the values below come from each group's
-            ' Meisai rows by position. They line up only if every group has one Meisai row per
-            ' entry, in the header's order.
-            If SetExcelTitleLine_Cross(wTbl_syu2, sheet, PO_ErrMsg) < 0 Then
-                Return wRtn
-            End If
 
 
-            ' Excelの指定シートへの書き込み行
-            iExcelRow = 5
-            Dim syu1_Cd As String
-            Dim syu1_Nm As String
-            Dim wItemNm As String
-            Dim wKeta As String
-            Dim wMeisaiDr() As System.Data.DataRow
-            For i As Integer = 0 To wTbl_syu1.Rows.Count - 1
-                syu1_Cd = CStr(wTbl_syu1.Rows(i)("SYUKEI_CD1")).Trim
-                syu1_Nm = CStr(wTbl_syu1.Rows(i)("SYUKEI_NM1")).Trim
-                ' Doubling single quotes keeps a code that contains ' from breaking the filter
-                ' expression.
-                wMeisaiDr = wTbl.Select(String.Format("SYUKEI_CD1 = '{0}'", syu1_Cd.Replace("'", "''")), "SYUKEI_CD2 " & m_joken.SortType(1))
+                ' Excelの指定シートへの書き込み行
+                iExcelRow = 5
+                Dim syu1_Cd As String
+                Dim syu1_Nm As String
+                Dim wItemNm As String
+                Dim wKeta As String
+                Dim wMeisaiDr() As System.Data.DataRow
+                For i As Integer = 0 To wTbl_syu1.Rows.Count - 1
+                    syu1_Cd = CStr(wTbl_syu1.Rows(i)("SYUKEI_CD1")).Trim
+                    syu1_Nm = CStr(wTbl_syu1.Rows(i)("SYUKEI_NM1")).Trim
+                    ' Doubling single quotes keeps a code that contains ' from breaking the filter
+                    ' expression.
+                    wMeisaiDr = wTbl.Select(String.Format("SYUKEI_CD1 = '{0}'", syu1_Cd.Replace("'", "''")), "SYUKEI_CD2 " & m_joken.SortType(1))
+                    For j As Integer = 0 To m_joken.OutputItem.Count - 1
+                        wItemNm = m_joken.OutputItem(j)
+                        wKeta = m_joken.OutputItemKeta(j)
+
+                        iExcelCol = 2
+                        ' Only the first item row of a group shows its code and name. Later rows get
+                        ' empty cells so the columns stay aligned.
+                        If j = 0 Then
+                            '集計項目①の出力
+                            If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
+                                If m_joken.CodeOn(0) Then
+                                    sheet.Cells(iExcelRow, iExcelCol).Value = syu1_Cd
+
+                                    iExcelCol = iExcelCol + 1
+                                End If
+                                sheet.Cells(iExcelRow, iExcelCol).Value = syu1_Nm
+
+                                iExcelCol = iExcelCol + 1
+                            Else
+
+                                sheet.Cells(iExcelRow, iExcelCol).Value = syu1_Cd
+
+                                iExcelCol = iExcelCol + 1
+                            End If
+                        Else
+                            If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
+                                If m_joken.CodeOn(0) Then
+                                    sheet.Cells(iExcelRow, iExcelCol).Value = ""
+
+                                    iExcelCol = iExcelCol + 1
+                                End If
+                                sheet.Cells(iExcelRow, iExcelCol).Value = ""
+
+                                iExcelCol = iExcelCol + 1
+                            Else
+
+                                sheet.Cells(iExcelRow, iExcelCol).Value = ""
+
+                                iExcelCol = iExcelCol + 1
+                            End If
+                        End If
+                        sheet.Cells(iExcelRow, iExcelCol).Value = wItemNm
+
+                        iExcelCol = iExcelCol + 1
+
+                        '各集計項目２の出力
+                        For sub_i As Integer = 0 To wMeisaiDr.Length - 1
+
+                            ' When codes are shown, each value is preceded by an empty cell that
+                            ' matches the code column in the header.
+                            If m_joken.CodeOn(1) Then
+                                sheet.Cells(iExcelRow, iExcelCol).Value = ""
+
+                                iExcelCol = iExcelCol + 1
+                            End If
+                            SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(wMeisaiDr(sub_i)(wItemNm)), wKeta, sheet)
+
+                            iExcelCol = iExcelCol + 1
+                        Next
+
+                        '項目を出力（数値フォーマットあり）
+                        '------------------------------------------------------
+                        '  小計行
+                        '------------------------------------------------------
+
+                        SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(wTbl_syu1.Rows(i)(wItemNm)), wKeta, sheet)
+                        iExcelCol = iExcelCol + 1
+
+                        iExcelRow = iExcelRow + 1
+                    Next
+                Next
+                ' The grand total takes one row per item. "合計" appears only on the first of these
+                ' rows.
                 For j As Integer = 0 To m_joken.OutputItem.Count - 1
                     wItemNm = m_joken.OutputItem(j)
                     wKeta = m_joken.OutputItemKeta(j)
 
                     iExcelCol = 2
-                    ' Only the first item row of a group shows its code and name. Later rows get
-                    ' empty cells so the columns stay aligned.
-                    If j = 0 Then
-                        '集計項目①の出力
-                        If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
-                            If m_joken.CodeOn(0) Then
-                                sheet.Cells(iExcelRow, iExcelCol).Value = syu1_Cd
-
-                                iExcelCol = iExcelCol + 1
-                            End If
-                            sheet.Cells(iExcelRow, iExcelCol).Value = syu1_Nm
-
-                            iExcelCol = iExcelCol + 1
-                        Else
-
-                            sheet.Cells(iExcelRow, iExcelCol).Value = syu1_Cd
+                    '集計項目１の出力(総合計行のため、白紙出力)
+                    If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
+                        If m_joken.CodeOn(0) Then
+                            sheet.Cells(iExcelRow, iExcelCol).Value = ""
 
                             iExcelCol = iExcelCol + 1
                         End If
+                        If j = 0 Then
+                            sheet.Cells(iExcelRow, iExcelCol).Value = "合計"
+                        Else
+                            sheet.Cells(iExcelRow, iExcelCol).Value = ""
+                        End If
+                        iExcelCol = iExcelCol + 1
                     Else
-                        If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
-                            If m_joken.CodeOn(0) Then
-                                sheet.Cells(iExcelRow, iExcelCol).Value = ""
-
-                                iExcelCol = iExcelCol + 1
-                            End If
-                            sheet.Cells(iExcelRow, iExcelCol).Value = ""
-
-                            iExcelCol = iExcelCol + 1
+                        If j = 0 Then
+                            sheet.Cells(iExcelRow, iExcelCol).Value = "合計"
                         Else
-
                             sheet.Cells(iExcelRow, iExcelCol).Value = ""
-
-                            iExcelCol = iExcelCol + 1
                         End If
+                        iExcelCol = iExcelCol + 1
                     End If
                     sheet.Cells(iExcelRow, iExcelCol).Value = wItemNm
 
                     iExcelCol = iExcelCol + 1
-
-                    '各集計項目２の出力
-                    For sub_i As Integer = 0 To wMeisaiDr.Length - 1
-
-                        ' When codes are shown, each value is preceded by an empty cell that
-                        ' matches the code column in the header.
+                    '項目データの出力（集計項目２）
+                    For i As Integer = 0 To wTbl_syu2.Rows.Count - 1
                         If m_joken.CodeOn(1) Then
                             sheet.Cells(iExcelRow, iExcelCol).Value = ""
 
                             iExcelCol = iExcelCol + 1
                         End If
-                        SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(wMeisaiDr(sub_i)(wItemNm)), wKeta, sheet)
 
+                        SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(wTbl_syu2.Rows(i)(wItemNm)), wKeta, sheet)
                         iExcelCol = iExcelCol + 1
                     Next
 
-                    '項目を出力（数値フォーマットあり）
-                    '------------------------------------------------------
-                    '  小計行
-                    '------------------------------------------------------
-
-                    SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(wTbl_syu1.Rows(i)(wItemNm)), wKeta, sheet)
+                    ' The overall total reads row 0 of kaisyaKei, so that table needs at least one
+                    ' row.
+                    SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(_dataSet.Tables("kaisyaKei").Rows(0)(wItemNm)), wKeta, sheet)
                     iExcelCol = iExcelCol + 1
-
                     iExcelRow = iExcelRow + 1
                 Next
-            Next
-            ' The grand total takes one row per item. "合計" appears only on the first of these
-            ' rows.
-            For j As Integer = 0 To m_joken.OutputItem.Count - 1
-                wItemNm = m_joken.OutputItem(j)
-                wKeta = m_joken.OutputItemKeta(j)
 
-                iExcelCol = 2
-                '集計項目１の出力(総合計行のため、白紙出力)
-                If m_joken.SyukeiCdFmt(0) = enmCdFormat.Normal Then
-                    If m_joken.CodeOn(0) Then
-                        sheet.Cells(iExcelRow, iExcelCol).Value = ""
+                EXCEL_MAXROW = iExcelRow - 1
+                ' The column count is taken from the last grand-total row, which spans every entry
+                ' column.
+                EXCEL_MAXCOL = iExcelCol - 1
+                With sheet.Cells(5, 2, EXCEL_MAXROW, EXCEL_MAXCOL) '枠線の指定
+                    .Style.Border.Bottom.Style = ExcelBorderStyle.Thin
+                    .Style.Border.Left.Style = ExcelBorderStyle.Thin
+                    .Style.Border.Right.Style = ExcelBorderStyle.Thin
+                End With
 
-                        iExcelCol = iExcelCol + 1
-                    End If
-                    If j = 0 Then
-                        sheet.Cells(iExcelRow, iExcelCol).Value = "合計"
-                    Else
-                        sheet.Cells(iExcelRow, iExcelCol).Value = ""
-                    End If
-                    iExcelCol = iExcelCol + 1
-                Else
-                    If j = 0 Then
-                        sheet.Cells(iExcelRow, iExcelCol).Value = "合計"
-                    Else
-                        sheet.Cells(iExcelRow, iExcelCol).Value = ""
-                    End If
-                    iExcelCol = iExcelCol + 1
-                End If
-                sheet.Cells(iExcelRow, iExcelCol).Value = wItemNm
+                For j As Integer = 3 To EXCEL_MAXCOL
+                    sheet.Column(j).AutoFit()
+                Next j
 
-                iExcelCol = iExcelCol + 1
-                '項目データの出力（集計項目２）
-                For i As Integer = 0 To wTbl_syu2.Rows.Count - 1
-                    If m_joken.CodeOn(1) Then
-                        sheet.Cells(iExcelRow, iExcelCol).Value = ""
+                '一番上のカーソルを合わせる
+                sheet.View.ActiveCell = "A1"
 
-                        iExcelCol = iExcelCol + 1
-                    End If
+                XlsPkg.SaveAs(New FileInfo(PI_FileNm))
 
-                    SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(wTbl_syu2.Rows(i)(wItemNm)), wKeta, sheet)
-                    iExcelCol = iExcelCol + 1
-                Next
-
-                ' The overall total reads row 0 of kaisyaKei, so that table needs at least one
-                ' row.
-                SetExcel_Value(wItemNm, iExcelRow, iExcelCol, CDec(_dataSet.Tables("kaisyaKei").Rows(0)(wItemNm)), wKeta, sheet)
-                iExcelCol = iExcelCol + 1
-                iExcelRow = iExcelRow + 1
-            Next
-
-            EXCEL_MAXROW = iExcelRow - 1
-            ' The column count is taken from the last grand-total row, which spans every entry
-            ' column.
-            EXCEL_MAXCOL = iExcelCol - 1
-            With sheet.Cells(5, 2, EXCEL_MAXROW, EXCEL_MAXCOL) '枠線の指定
-                .Style.Border.Bottom.Style = ExcelBorderStyle.Thin
-                .Style.Border.Left.Style = ExcelBorderStyle.Thin
-                .Style.Border.Right.Style = ExcelBorderStyle.Thin
-            End With
-
-            For j As Integer = 3 To EXCEL_MAXCOL
-                sheet.Column(j).AutoFit()
-            Next j
-
-            '一番上のカーソルを合わせる
-            sheet.View.ActiveCell = "A1"
-
-            XlsPkg.SaveAs(New FileInfo(PI_FileNm))
-
-            COM08_OpenFile(PI_FileNm)
-            wRtn = 0
+                COM08_OpenFile(PI_FileNm)
+                wRtn = 0
             End Using
 
         Catch ex As Exception

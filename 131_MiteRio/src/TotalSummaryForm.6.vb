@@ -707,28 +707,28 @@ Partial Public Class TotalSummaryForm
 
         Try
             Using folderDlg As New FolderBrowserDialog
-            ' The trimmed text is written back, so the blank test below and the dialog start path
-            ' both use it.
-            Me.DirectoryNameText.Text = Me.DirectoryNameText.Text.Trim
+                ' The trimmed text is written back, so the blank test below and the dialog start path
+                ' both use it.
+                Me.DirectoryNameText.Text = Me.DirectoryNameText.Text.Trim
 
-            ' A previously entered folder is preselected; otherwise browsing starts at the
-            ' desktop.
-            If Me.DirectoryNameText.Text <> "" Then
-                '選択済みのフォルダを指定する
-                folderDlg.SelectedPath = Me.DirectoryNameText.Text
-            Else
-                'ルートフォルダを指定する
-                folderDlg.RootFolder = Environment.SpecialFolder.Desktop
-            End If
-            '上部に表示する説明テキストを指定する
-            folderDlg.Description = "ファイルの出力先フォルダを選択してください"
+                ' A previously entered folder is preselected; otherwise browsing starts at the
+                ' desktop.
+                If Me.DirectoryNameText.Text <> "" Then
+                    '選択済みのフォルダを指定する
+                    folderDlg.SelectedPath = Me.DirectoryNameText.Text
+                Else
+                    'ルートフォルダを指定する
+                    folderDlg.RootFolder = Environment.SpecialFolder.Desktop
+                End If
+                '上部に表示する説明テキストを指定する
+                folderDlg.Description = "ファイルの出力先フォルダを選択してください"
 
-            'ダイアログを表示する
-            If folderDlg.ShowDialog() = DialogResult.OK Then
-                ' Changes the folder only on OK; Cancel keeps the previous text.
-                Me.DirectoryNameText.Text = folderDlg.SelectedPath
-                Me.DirectoryNameText.Focus()
-            End If
+                'ダイアログを表示する
+                If folderDlg.ShowDialog() = DialogResult.OK Then
+                    ' Changes the folder only on OK; Cancel keeps the previous text.
+                    Me.DirectoryNameText.Text = folderDlg.SelectedPath
+                    Me.DirectoryNameText.Focus()
+                End If
             End Using
 
         Catch ex As Exception

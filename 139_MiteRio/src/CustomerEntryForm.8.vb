@@ -73,97 +73,97 @@ Partial Public Class CustomerEntryForm
             e.Result = -255
 
             Me.Invoke(New MethodInvoker(Sub()
-            With MDL_M32_Main.m_clsToksk.m_Joken
-                ' The additions below use +=, so they depend on this reset. Without it they would
-                ' keep adding onto the previous search's values.
-                .Initialize()
-
-                .SiyoKbn = MstDef.defFindSiyoKbn.All
-
-                '締め区分
-                If chkFindSimeTuki.Checked = True Then
-                    ' SimeType is a bit set built by adding onto the value left by Initialize.
-                    ' chkFindSimeTuki adds 1, chkFindSimeSyu adds 2 and chkFindSimeTudo adds 4, so
-                    ' Tuki plus Tudo gives 5.
-                    .SimeType += 1
-                End If
-                If chkFindSimeSyu.Checked = True Then
-                    .SimeType += 2
-                End If
-                If chkFindSimeTudo.Checked = True Then
-                    .SimeType += 4
-                End If
-
-                '税処理区分
-                If chkFindTaxProcSoto.Checked = True Then
-                    ' TaxProcKbn is a bit set built the same way: Ikkatu 1, Soto 2, Uti 4, Nasi 8.
-                    ' Soto and Uti together give 6. The bit values do not follow the order of the
-                    ' checks.
-                    .TaxProcKbn += 2
-                End If
-                If chkFindTaxProcUti.Checked = True Then
-                    .TaxProcKbn += 4
-                End If
-                If chkFindTaxProcIkkatu.Checked = True Then
-                    .TaxProcKbn += 1
-                End If
-                If chkFindTaxProcNasi.Checked = True Then
-                    .TaxProcKbn += 8
-                End If
-
-                '外貨区分
-                If chkFindGakikokuUti.Checked = True And chkFindGakikokuSoto.Checked = True Then
-                    ' Checking both boxes maps to All, and exactly one box maps to its side. With
-                    ' neither checked, GaikokuFl keeps the value Initialize gave it.
-                    .GaikokuFl = CLS_M32_Toksk.enmFindGaikokuFl.All
-                Else
-                    If chkFindGakikokuUti.Checked = True Then
-                        .GaikokuFl = CLS_M32_Toksk.enmFindGaikokuFl.Uti
-                    ElseIf chkFindGakikokuSoto.Checked = True Then
-                        .GaikokuFl = CLS_M32_Toksk.enmFindGaikokuFl.Soto
-                    End If
-                End If
-
-                .SeqskCd = txtFindSeqskCd.Text
-
-                .SimeYmd_Any = txtFindSimebi.Text
-
-                ' Only the address is trimmed here. The code boxes are passed on as entered.
-                .Adr_Like = txtFindAdr.Text.Trim
-
-                .TokskBnrCd1 = txtFindTokskBnrCd1.Text
-                .TokskBnrCd2 = txtFindTokskBnrCd2.Text
-                .TokskBnrCd3 = txtFindTokskBnrCd3.Text
-                .TokskBnrCd4 = txtFindTokskBnrCd4.Text
-                .TokskBnrCd5 = txtFindTokskBnrCd5.Text
-
-
-                .TikuCd = txtFindTikuCd.Text
-
-                .NyukinGrpKbn = cboFindNyukinGrpKbn.Text
-
-                '事業所抽出条件
-                If CStr(cboItiranJigyou.SelectedItem.Tag).Trim <> "" Then
-                    .JigyouCd = CStr(cboItiranJigyou.SelectedItem.Tag)
-                End If
-            End With
-
-
-            '検索条件
-            txtJoken.Text = Trim(txtJoken.Text)
-            If txtJoken.Text <> "" Then
                 With MDL_M32_Main.m_clsToksk.m_Joken
-                    ' Only one text condition is set. Nm_Like is used when neither the code option
-                    ' nor the Km option is checked.
-                    If radSearchCd.Checked = True Then
-                        .Cd_Like = txtJoken.Text
-                    ElseIf radSearchKm.Checked = True Then
-                        .Km_Like = txtJoken.Text
+                    ' The additions below use +=, so they depend on this reset. Without it they would
+                    ' keep adding onto the previous search's values.
+                    .Initialize()
+
+                    .SiyoKbn = MstDef.defFindSiyoKbn.All
+
+                    '締め区分
+                    If chkFindSimeTuki.Checked = True Then
+                        ' SimeType is a bit set built by adding onto the value left by Initialize.
+                        ' chkFindSimeTuki adds 1, chkFindSimeSyu adds 2 and chkFindSimeTudo adds 4, so
+                        ' Tuki plus Tudo gives 5.
+                        .SimeType += 1
+                    End If
+                    If chkFindSimeSyu.Checked = True Then
+                        .SimeType += 2
+                    End If
+                    If chkFindSimeTudo.Checked = True Then
+                        .SimeType += 4
+                    End If
+
+                    '税処理区分
+                    If chkFindTaxProcSoto.Checked = True Then
+                        ' TaxProcKbn is a bit set built the same way: Ikkatu 1, Soto 2, Uti 4, Nasi 8.
+                        ' Soto and Uti together give 6. The bit values do not follow the order of the
+                        ' checks.
+                        .TaxProcKbn += 2
+                    End If
+                    If chkFindTaxProcUti.Checked = True Then
+                        .TaxProcKbn += 4
+                    End If
+                    If chkFindTaxProcIkkatu.Checked = True Then
+                        .TaxProcKbn += 1
+                    End If
+                    If chkFindTaxProcNasi.Checked = True Then
+                        .TaxProcKbn += 8
+                    End If
+
+                    '外貨区分
+                    If chkFindGakikokuUti.Checked = True And chkFindGakikokuSoto.Checked = True Then
+                        ' Checking both boxes maps to All, and exactly one box maps to its side. With
+                        ' neither checked, GaikokuFl keeps the value Initialize gave it.
+                        .GaikokuFl = CLS_M32_Toksk.enmFindGaikokuFl.All
                     Else
-                        .Nm_Like = txtJoken.Text
+                        If chkFindGakikokuUti.Checked = True Then
+                            .GaikokuFl = CLS_M32_Toksk.enmFindGaikokuFl.Uti
+                        ElseIf chkFindGakikokuSoto.Checked = True Then
+                            .GaikokuFl = CLS_M32_Toksk.enmFindGaikokuFl.Soto
+                        End If
+                    End If
+
+                    .SeqskCd = txtFindSeqskCd.Text
+
+                    .SimeYmd_Any = txtFindSimebi.Text
+
+                    ' Only the address is trimmed here. The code boxes are passed on as entered.
+                    .Adr_Like = txtFindAdr.Text.Trim
+
+                    .TokskBnrCd1 = txtFindTokskBnrCd1.Text
+                    .TokskBnrCd2 = txtFindTokskBnrCd2.Text
+                    .TokskBnrCd3 = txtFindTokskBnrCd3.Text
+                    .TokskBnrCd4 = txtFindTokskBnrCd4.Text
+                    .TokskBnrCd5 = txtFindTokskBnrCd5.Text
+
+
+                    .TikuCd = txtFindTikuCd.Text
+
+                    .NyukinGrpKbn = cboFindNyukinGrpKbn.Text
+
+                    '事業所抽出条件
+                    If CStr(cboItiranJigyou.SelectedItem.Tag).Trim <> "" Then
+                        .JigyouCd = CStr(cboItiranJigyou.SelectedItem.Tag)
                     End If
                 End With
-            End If
+
+
+                '検索条件
+                txtJoken.Text = Trim(txtJoken.Text)
+                If txtJoken.Text <> "" Then
+                    With MDL_M32_Main.m_clsToksk.m_Joken
+                        ' Only one text condition is set. Nm_Like is used when neither the code option
+                        ' nor the Km option is checked.
+                        If radSearchCd.Checked = True Then
+                            .Cd_Like = txtJoken.Text
+                        ElseIf radSearchKm.Checked = True Then
+                            .Km_Like = txtJoken.Text
+                        Else
+                            .Nm_Like = txtJoken.Text
+                        End If
+                    End With
+                End If
             End Sub))
 
             ' GetToksk fills m_tokskData, which bgWorkerHyoji_RunWorkerCompleted reads after this

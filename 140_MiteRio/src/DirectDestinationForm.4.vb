@@ -525,28 +525,28 @@ Partial Public Class DirectDestinationForm
 
             '検索条件セット
             Me.Invoke(New MethodInvoker(Sub()
-            With m_clsChokuso.m_Joken
-                .Initialize()
-                ' A blank tag on the selected office leaves BusinessCode unset after Initialize,
-                ' so all offices are listed.
-                If CStr(cboItiranJigyou.SelectedItem.Tag).Trim <> "" Then
-                    .BusinessCode = cboItiranJigyou.SelectedItem.Tag   '選択事業所のコード
-                End If
-                ' The trimmed text is written back to the box; an all-blank entry sets no text
-                ' pattern.
-                txtJoken.Text = Trim(txtJoken.Text)
-                If txtJoken.Text <> "" Then
-                    ' Only one pattern is set: code or kana when that radio is checked, otherwise
-                    ' name.
-                    If radSearchCd.Checked Then
-                        .Cd_Like = txtJoken.Text
-                    ElseIf radSearchKm.Checked Then
-                        .Km_Like = txtJoken.Text
-                    Else
-                        .Nm_Like = txtJoken.Text
+                With m_clsChokuso.m_Joken
+                    .Initialize()
+                    ' A blank tag on the selected office leaves BusinessCode unset after Initialize,
+                    ' so all offices are listed.
+                    If CStr(cboItiranJigyou.SelectedItem.Tag).Trim <> "" Then
+                        .BusinessCode = cboItiranJigyou.SelectedItem.Tag   '選択事業所のコード
                     End If
-                End If
-            End With
+                    ' The trimmed text is written back to the box; an all-blank entry sets no text
+                    ' pattern.
+                    txtJoken.Text = Trim(txtJoken.Text)
+                    If txtJoken.Text <> "" Then
+                        ' Only one pattern is set: code or kana when that radio is checked, otherwise
+                        ' name.
+                        If radSearchCd.Checked Then
+                            .Cd_Like = txtJoken.Text
+                        ElseIf radSearchKm.Checked Then
+                            .Km_Like = txtJoken.Text
+                        Else
+                            .Nm_Like = txtJoken.Text
+                        End If
+                    End If
+                End With
             End Sub))
 
             If m_clsChokuso.GetChokuso(m_chokusoData, FncName) < 0 Then

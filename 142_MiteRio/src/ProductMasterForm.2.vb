@@ -344,22 +344,22 @@ Partial Public Class ProductMasterForm
                     Case "一覧表示項目設定(&I)"
                         Using clsFrm As New FRM_M52_ItiranCol
 
-                        ' Loads m_itiranColSelect from the settings file first if it is not yet
-                        ' loaded.
-                        If m_itiranColSelect Is Nothing Then
-                            Call ReadSetteiFile()
-                        End If
+                            ' Loads m_itiranColSelect from the settings file first if it is not yet
+                            ' loaded.
+                            If m_itiranColSelect Is Nothing Then
+                                Call ReadSetteiFile()
+                            End If
 
-                        ' On Cancel nothing is written and the columns stay as they are. On OK the
-                        ' choice is saved and then applied to the list.
-                        If clsFrm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
-                            Exit Sub
-                        End If
-                        'ファイル書出し
-                        Call WriteSetteiFile()
+                            ' On Cancel nothing is written and the columns stay as they are. On OK the
+                            ' choice is saved and then applied to the list.
+                            If clsFrm.ShowDialog(Me) <> System.Windows.Forms.DialogResult.OK Then
+                                Exit Sub
+                            End If
+                            'ファイル書出し
+                            Call WriteSetteiFile()
 
-                        '一覧列表示の切り替え
-                        SetColumnHyoji_Itiran()
+                            '一覧列表示の切り替え
+                            SetColumnHyoji_Itiran()
                         End Using
 
                 End Select

@@ -479,86 +479,86 @@ Partial Public Class ProductMasterForm
             e.Result = -255
 
             Me.Invoke(New MethodInvoker(Sub()
-            With MDL_M52_Main._product.m_Joken
-                ' The conditions object is shared at module level and reused for every load. It is
-                ' reset first so no filter from an earlier load survives.
-                .Initialize()
-                ' SiyoKbn starts as All, so leaving both use checkboxes clear means no filter.
-                ' ZaikoYouhi and LotFl have no such default here; with neither box checked they
-                ' keep whatever Initialize set.
-                .SiyoKbn = MstDef.defFindSiyoKbn.All
-                .HinBnrCd1 = Me.txtFindHinBnrCd1.Text
-                .HinBnrCd2 = Me.txtFindHinBnrCd2.Text
-                .HinBnrCd3 = Me.txtFindHinBnrCd3.Text
-                .HinBnrCd4 = Me.txtFindHinBnrCd4.Text
-                .HinBnrCd5 = Me.txtFindHinBnrCd5.Text
-                .HinBnrCd6 = Me.txtFindHinBnrCd6.Text
-                .SirskCd = Me.txtFindSirskCd.Text
-                .SoukoCd = Me.txtFindSoukoCd.Text
-
-                If Me.chkFindZaikoYou.Checked = True And Me.chkFindZaikoHi.Checked = True Then
-                    .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.All
-                Else
-                    If Me.chkFindZaikoYou.Checked = True Then
-                        .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.Need
-                    ElseIf Me.chkFindZaikoHi.Checked = True Then
-                        .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.NotNeed
-                    End If
-                End If
-
-                If Me.chkFindKoseiIppan.Checked = True Then
-                    ' KouseiFl is built as bit flags: 1 for one checkbox, 2 for the other, 3 when
-                    ' both are checked. It is added with += onto whatever Initialize left, so
-                    ' Initialize must run first on this shared object.
-                    .KouseiFl += 1
-                End If
-                If Me.chkFindKoseiKansei.Checked = True Then
-                    .KouseiFl += 2
-                End If
-
-
-                If Me.chkFindSiyoOn.Checked = True And Me.chkFindSiyoOff.Checked = True Then
+                With MDL_M52_Main._product.m_Joken
+                    ' The conditions object is shared at module level and reused for every load. It is
+                    ' reset first so no filter from an earlier load survives.
+                    .Initialize()
+                    ' SiyoKbn starts as All, so leaving both use checkboxes clear means no filter.
+                    ' ZaikoYouhi and LotFl have no such default here; with neither box checked they
+                    ' keep whatever Initialize set.
                     .SiyoKbn = MstDef.defFindSiyoKbn.All
-                Else
-                    If Me.chkFindSiyoOn.Checked = True Then
-                        .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOn
-                    ElseIf Me.chkFindSiyoOff.Checked = True Then
-                        .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOff
-                    End If
-                End If
+                    .HinBnrCd1 = Me.txtFindHinBnrCd1.Text
+                    .HinBnrCd2 = Me.txtFindHinBnrCd2.Text
+                    .HinBnrCd3 = Me.txtFindHinBnrCd3.Text
+                    .HinBnrCd4 = Me.txtFindHinBnrCd4.Text
+                    .HinBnrCd5 = Me.txtFindHinBnrCd5.Text
+                    .HinBnrCd6 = Me.txtFindHinBnrCd6.Text
+                    .SirskCd = Me.txtFindSirskCd.Text
+                    .SoukoCd = Me.txtFindSoukoCd.Text
 
-                If Me.chkFindLotFl_Normal.Checked = True And Me.chkFindLotFl_Lot.Checked = True Then
-                    .LotFl = CLS_M52_Hin.enmFindLotFl.All
-                Else
-                    If Me.chkFindLotFl_Normal.Checked = True Then
-                        .LotFl = CLS_M52_Hin.enmFindLotFl.Normal
-                    ElseIf Me.chkFindLotFl_Lot.Checked = True Then
-                        .LotFl = CLS_M52_Hin.enmFindLotFl.Lot
-                    End If
-                End If
-
-                ' A blank tag on the selected office means no office filter.
-                If CStr(Me.cboItiranJigyou.SelectedItem.Tag).Trim <> "" Then
-                    .JigyouCd = CStr(Me.cboItiranJigyou.SelectedItem.Tag)
-                End If
-
-                ' The search text is trimmed in place, so the box shows what was actually searched
-                ' for. Text that trims to empty adds no text condition.
-                Me.txtJoken.Text = Trim(Me.txtJoken.Text)
-                If Me.txtJoken.Text <> "" Then
-                    ' Code, then reading, then name. Name is also used when none of the three
-                    ' options is checked.
-                    If Me.radSearchCd.Checked = True Then
-                        .Cd_Like = Me.txtJoken.Text
-                    ElseIf Me.radSearchKm.Checked = True Then
-                        .Km_Like = Me.txtJoken.Text
+                    If Me.chkFindZaikoYou.Checked = True And Me.chkFindZaikoHi.Checked = True Then
+                        .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.All
                     Else
-                        .Nm_Like = Me.txtJoken.Text
+                        If Me.chkFindZaikoYou.Checked = True Then
+                            .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.Need
+                        ElseIf Me.chkFindZaikoHi.Checked = True Then
+                            .ZaikoYouhi = CLS_M52_Hin.enmFindZaikoYouhi.NotNeed
+                        End If
                     End If
-                End If
 
-            End With
-                                        End Sub))
+                    If Me.chkFindKoseiIppan.Checked = True Then
+                        ' KouseiFl is built as bit flags: 1 for one checkbox, 2 for the other, 3 when
+                        ' both are checked. It is added with += onto whatever Initialize left, so
+                        ' Initialize must run first on this shared object.
+                        .KouseiFl += 1
+                    End If
+                    If Me.chkFindKoseiKansei.Checked = True Then
+                        .KouseiFl += 2
+                    End If
+
+
+                    If Me.chkFindSiyoOn.Checked = True And Me.chkFindSiyoOff.Checked = True Then
+                        .SiyoKbn = MstDef.defFindSiyoKbn.All
+                    Else
+                        If Me.chkFindSiyoOn.Checked = True Then
+                            .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOn
+                        ElseIf Me.chkFindSiyoOff.Checked = True Then
+                            .SiyoKbn = MstDef.defFindSiyoKbn.SiyoOff
+                        End If
+                    End If
+
+                    If Me.chkFindLotFl_Normal.Checked = True And Me.chkFindLotFl_Lot.Checked = True Then
+                        .LotFl = CLS_M52_Hin.enmFindLotFl.All
+                    Else
+                        If Me.chkFindLotFl_Normal.Checked = True Then
+                            .LotFl = CLS_M52_Hin.enmFindLotFl.Normal
+                        ElseIf Me.chkFindLotFl_Lot.Checked = True Then
+                            .LotFl = CLS_M52_Hin.enmFindLotFl.Lot
+                        End If
+                    End If
+
+                    ' A blank tag on the selected office means no office filter.
+                    If CStr(Me.cboItiranJigyou.SelectedItem.Tag).Trim <> "" Then
+                        .JigyouCd = CStr(Me.cboItiranJigyou.SelectedItem.Tag)
+                    End If
+
+                    ' The search text is trimmed in place, so the box shows what was actually searched
+                    ' for. Text that trims to empty adds no text condition.
+                    Me.txtJoken.Text = Trim(Me.txtJoken.Text)
+                    If Me.txtJoken.Text <> "" Then
+                        ' Code, then reading, then name. Name is also used when none of the three
+                        ' options is checked.
+                        If Me.radSearchCd.Checked = True Then
+                            .Cd_Like = Me.txtJoken.Text
+                        ElseIf Me.radSearchKm.Checked = True Then
+                            .Km_Like = Me.txtJoken.Text
+                        Else
+                            .Nm_Like = Me.txtJoken.Text
+                        End If
+                    End If
+
+                End With
+            End Sub))
             ' A negative return means failure with strMsg already filled, and e.Result stays -255.
             If MDL_M52_Main._product.GetHin(m_hinData, strMsg) < 0 Then
                 Exit Try
