@@ -240,13 +240,13 @@ Partial Public Class CustomerEntryForm
                 Dim i As Integer
                 ' Month days stop at 27. The only value above that is the "99" entry added after
                 ' the loop.
-                For i = 1 To 27    '#Issue61
+                For i = 1 To 27
                     cboSimeYmd1.Items.Add(i)
                 Next
                 cboSimeYmd1.Items.Add("99")
                 ' The second and third cutoffs start at 0, unlike the first, so index 0 is their
                 ' default.
-                For i = 0 To 27    '#Issue61
+                For i = 0 To 27
                     cboSimeYmd2.Items.Add(i)
                     cboSimeYmd3.Items.Add(i)
                 Next

@@ -5,7 +5,7 @@ Imports System.Reflection
 Imports Xunit
 
 ''' <summary>
-''' 画面が入力を受けること（issue 21）：Load で使用不可にして一覧を読んだ画面（002 M65）、閉じずに隠れる参照画面
+''' 画面が入力を受けること：Load で使用不可にして一覧を読んだ画面（002 M65）、閉じずに隠れる参照画面
 ''' （047 LU54 の受注No参照）のあと、画面とそのウィンドウが使用可に戻ること。ウィンドウが入力を受けるかは
 ''' 表示系（Mono の XplatUI、Windows には無い）の IsEnabled で見る。表示が要る：xvfb-run。
 ''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。会社 0001・担当者 9999。
