@@ -426,7 +426,7 @@ Partial Public Class BudgetRegistrationForm
         End Try
 
         ' Tells the caller whether the key was used for moving between cells.
-        Return e.Handled '2020/05/13 SYS-#336
+        Return e.Handled '2020/05/13
     End Function
 #End Region
 
@@ -442,7 +442,7 @@ Partial Public Class BudgetRegistrationForm
         Try
 
             ' The floating editor is hidden before the checks and the save run.
-            HideEditor(True)      '2020/01/10 SYS-#273
+            HideEditor(True)      '2020/01/10
             lblSetumei.Text = ""
 
             Me.Enabled = False
@@ -490,7 +490,7 @@ Partial Public Class BudgetRegistrationForm
 
         Try
 
-            HideEditor(True)      '2020/01/10 SYS-#273
+            HideEditor(True)      '2020/01/10
 
             ' Confirmation is asked only while the save button is enabled; on No the editor goes
             ' back to its cell, or to row 0, column 1 when there is no current row.

@@ -25,7 +25,7 @@ Partial Public Class BudgetRegistrationForm
     Private m_curRow, m_curCol As Integer
     Private m_curEditor As Control
 
-    Private m_SpdMouseDownFlg As Boolean = False                    ''#0019
+    Private m_SpdMouseDownFlg As Boolean = False
 
     Private m_outPageCount As Integer
     Private m_xlsOutRowCount As Integer

@@ -20,7 +20,7 @@ Partial Module JournalExportModule
                                              Optional ByVal PI_MiharaiKariKmk As String = "",
                                              Optional ByVal PI_MiharaiKasiKmk As String = "",
                                              Optional ByVal PI_MiharaiFusen1 As Integer = 0,
-                                             Optional ByVal PI_MiharaiFusen2 As Integer = 0) As Integer 'URI課題対応(2012/07/06)
+                                             Optional ByVal PI_MiharaiFusen2 As Integer = 0) As Integer
 
         ' Return codes: 0 success, 15 when the query reports Inv, -100 on cancel; a failed query
         ' or any exception leaves -255 with PO_ErrMsg set.
@@ -55,7 +55,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " (" 'WF21_SIWAKE_SHAをC81と組み合わせたSELECT
 
             strSQL = strSQL & "SELECT "
-            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                                'URI課題対応(2012/04/27)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "
             Else
                 ' Without department split, a blank column still exists under this name so reads
@@ -68,7 +68,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " SW.M24_YAYOI_HJO, "
             ' TEG_NO and TEG_YMD are not grouped; when a group holds several, only the largest of
             ' each is kept.
-            strSQL = strSQL & " MAX(SW.TEG_NO) AS TEG_NO, "                               'URI課題対応#15137 2014.05.08 ADD
+            strSQL = strSQL & " MAX(SW.TEG_NO) AS TEG_NO, "                               ' 2014.05.08 ADD
             strSQL = strSQL & " MAX(SW.TEG_YMD) AS TEG_YMD, "
             strSQL = strSQL & " SW.KARI_KMK, "
             strSQL = strSQL & " SW.KASI_KMK, "
@@ -112,7 +112,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & "  (SW.DENKU_CD = YSM.DENKU_CD AND "
             ' Single quotes in the company code are doubled so the value stays inside the SQL
             ' string literal.
-            strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "      'URI課題対応#16963 2014/11/17 add
+            strSQL = strSQL & "   YSM.KAISYA_CD = '" & Replace(FK01.gstrKaiCd, "'", "''") & "' AND "      ' 2014/11/17 add
             strSQL = strSQL & "   YSM.TENKI_KBN = " & CType(4, String) & ") "
 
             strSQL = strSQL & "WHERE "
@@ -125,7 +125,7 @@ Partial Module JournalExportModule
             End If
 
             strSQL = strSQL & "GROUP BY "
-            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                                 'URI課題対応(2012/04/27)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " SW.M28_YAYOI_BMN, "
             End If
             strSQL = strSQL & " SW.DENKU_CD, "
@@ -160,7 +160,7 @@ Partial Module JournalExportModule
             strSQL = strSQL & " NOT (WK.KIN = 0 AND WK.ZEIOFF = 0 AND WK.ZEI = 0) "
 
             strSQL = strSQL & "ORDER BY "
-            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                                  'URI課題対応(2012/04/27)
+            If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                 strSQL = strSQL & " WK.M28_YAYOI_BMN, WK.KARI_KMK, WK.DENKU_CD "
             Else
                 strSQL = strSQL & " WK.KARI_KMK, WK.DENKU_CD "
@@ -285,7 +285,7 @@ Partial Module JournalExportModule
                     End If
 
                     '借方部門
-                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                          'URI課題対応(2012/04/27)
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         ' Flag 1 takes the group's department; otherwise the fixed department set
                         ' in C81 is used.
                         If CInt(drRow.Item("C81_KARI_BMN_FL")) = 1 Then
@@ -305,7 +305,7 @@ Partial Module JournalExportModule
                     .KARI_ZEIKBN = CType(drRow.Item("C81_KARI_ZEIKBN"), String).Trim & zeirit & "%"
                     ' A blank category leaves only the rate text, for example "10%", which is
                     ' replaced by 対象外.
-                    If (.KARI_ZEIKBN = zeirit & "%") Then                                 'URI課題対応(2012/03/02)
+                    If (.KARI_ZEIKBN = zeirit & "%") Then
                         .KARI_ZEIKBN = "対象外"
                     End If
 
@@ -326,7 +326,7 @@ Partial Module JournalExportModule
                     End If
 
                     '貸方部門
-                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then                          'URI課題対応(2012/04/27)
+                    If FK01.gunySIWAKE_BMN = FKDef.genmSiwakeBmn.Ari Then
                         If CInt(drRow.Item("C81_KASI_BMN_FL")) = 1 Then
                             .KASI_BMN = Trim(tGrpKey_M.BUKA_YAYOI_BMN)  '2010.12.16 update
                         Else
@@ -551,10 +551,10 @@ Partial Module JournalExportModule
             .MEMO = ""
 
             '付箋１
-            .FUSEN1 = PI_MiharaiFusen1 'URI課題対応(2012/07/06)
+            .FUSEN1 = PI_MiharaiFusen1
 
             '付箋２
-            .FUSEN2 = PI_MiharaiFusen2 'URI課題対応(2012/07/06)
+            .FUSEN2 = PI_MiharaiFusen2
 
             '調整仕訳
             .TYOUSEI = "no"
@@ -581,7 +581,7 @@ Partial Module JournalExportModule
                                    ByVal PI_ZeiritKbn As FKDef.genmZeiRitKbn, _
                                    ByVal PI_Zeirit As Integer, _
                                    ByVal PI_ZeidenFl As FKDef.genmZeidenFl, _
-                                   ByVal PI_IsGyakuSiwake As Boolean) As String 'URI課題対応(2012/06/22)
+                                   ByVal PI_IsGyakuSiwake As Boolean) As String
         Dim strTgt As String = ""
 
         Select Case PI_TenkiKbn

@@ -22,11 +22,11 @@ Partial Module JournalExportModule
             ' The INSERT column list and the SELECT list match by position. Adding or moving a
             ' column in one list requires the same change at the same position in the other.
             strSql = strSql & "INSERT INTO WF21_SIWAKE_SIR ("
-            'Ver8.0.0.0(安調課No.37) ↓↓↓
+            'Ver8.0.0.0 ↓↓↓
             strSql = strSql & " DATA_KBN, "
-            'Ver8.0.0.0(安調課No.37) ↑↑↑
+            'Ver8.0.0.0 ↑↑↑
             strSql = strSql & " DATA_NO, "
-            strSql = strSql & " MEI_SEQ,"       'Ver6.0.0.4(No.22) 2014/08/13 追加
+            strSql = strSql & " MEI_SEQ,"       'Ver6.0.0.4 2014/08/13 追加
             strSql = strSql & " LINE_NO, "
             strSql = strSql & " DEN_YMD, "
             strSql = strSql & " DEN_NO, "
@@ -55,18 +55,18 @@ Partial Module JournalExportModule
             strSql = strSql & " KIN, "
             strSql = strSql & " ZEIOFF, "
             strSql = strSql & " ZEI, "
-            strSql = strSql & " IKKATUZEI," 'Ver8.0.0.0(安調課No.37)
+            strSql = strSql & " IKKATUZEI," 'Ver8.0.0.0
             strSql = strSql & " KARI_KMK, "
             strSql = strSql & " KASI_KMK "
             strSql = strSql & ") "
             ' Rows from the current tables always get DATA_KBN 0 and LOG_FL 0. Rows from history
             ' get the caller's PI_DataKbn instead.
             strSql = strSql & "SELECT "
-            'Ver8.0.0.0(安調課No.37) ↓↓↓
+            'Ver8.0.0.0 ↓↓↓
             strSql = strSql & " " & 0 & " AS DATA_KBN, "
-            'Ver8.0.0.0(安調課No.37) ↑↑↑
+            'Ver8.0.0.0 ↑↑↑
             strSql = strSql & " SH.DATA_NO, "
-            strSql = strSql & " SB.MEI_SEQ,"    'Ver6.0.0.4(No.22) 2014/08/13 追加
+            strSql = strSql & " SB.MEI_SEQ,"    'Ver6.0.0.4 2014/08/13 追加
             strSql = strSql & " SB.LINE_NO, "
             strSql = strSql & " SH.DEN_YMD, "
             strSql = strSql & " SH.DEN_NO, "
@@ -109,11 +109,11 @@ Partial Module JournalExportModule
             strSql = strSql & " SB.ZEI, "
             ' The lump-sum tax column depends on the denku code: 995 reads KAIK_IKKATUZEI, 997
             ' reads MIHA_IKKATUZEI, and all other codes read IKKATUZEI.
-            strSql = strSql & " (CASE SB.DENKU_CD "                      'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "   WHEN '995' THEN SB.KAIK_IKKATUZEI "    'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "   WHEN '997' THEN SB.MIHA_IKKATUZEI "    'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "   ELSE SB.IKKATUZEI "                    'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "  END) AS IKKATUZEI, " 'Ver8.0.0.0(安調課No.37)
+            strSql = strSql & " (CASE SB.DENKU_CD "                      'Ver8.0.0.0
+            strSql = strSql & "   WHEN '995' THEN SB.KAIK_IKKATUZEI "    'Ver8.0.0.0
+            strSql = strSql & "   WHEN '997' THEN SB.MIHA_IKKATUZEI "    'Ver8.0.0.0
+            strSql = strSql & "   ELSE SB.IKKATUZEI "                    'Ver8.0.0.0
+            strSql = strSql & "  END) AS IKKATUZEI, " 'Ver8.0.0.0
             strSql = strSql & " YSM.KARI_KMK, "
             strSql = strSql & " YSM.KASI_KMK "
             strSql = strSql & "FROM "
@@ -255,7 +255,7 @@ Partial Module JournalExportModule
             strSql = strSql & "INSERT INTO WF21_SIWAKE_SIR ("
             strSql = strSql & " DATA_KBN, "
             strSql = strSql & " DATA_NO, "
-            strSql = strSql & " MEI_SEQ,"       'Ver6.0.0.4(No.22) 2014/08/13 追加
+            strSql = strSql & " MEI_SEQ,"       'Ver6.0.0.4 2014/08/13 追加
             strSql = strSql & " LINE_NO, "
             strSql = strSql & " DEN_YMD, "
             strSql = strSql & " DEN_NO, "
@@ -284,14 +284,14 @@ Partial Module JournalExportModule
             strSql = strSql & " KIN, "
             strSql = strSql & " ZEIOFF, "
             strSql = strSql & " ZEI, "
-            strSql = strSql & " IKKATUZEI," 'Ver8.0.0.0(安調課No.37)
+            strSql = strSql & " IKKATUZEI," 'Ver8.0.0.0
             strSql = strSql & " KARI_KMK, "
             strSql = strSql & " KASI_KMK "
             strSql = strSql & ") "
             strSql = strSql & "SELECT "
             strSql = strSql & " " & PI_DataKbn & " AS DATA_KBN, "
             strSql = strSql & " SHL.DATA_NO, "
-            strSql = strSql & " SBL.MEI_SEQ,"    'Ver6.0.0.4(No.22) 2014/08/13 追加
+            strSql = strSql & " SBL.MEI_SEQ,"    'Ver6.0.0.4 2014/08/13 追加
             strSql = strSql & " SBL.LINE_NO, "
             strSql = strSql & " SHL.DEN_YMD, "
             strSql = strSql & " SHL.DEN_NO, "
@@ -338,11 +338,11 @@ Partial Module JournalExportModule
             strSql = strSql & " SBL.KIN, "
             strSql = strSql & " SBL.ZEIOFF, "
             strSql = strSql & " SBL.ZEI, "
-            strSql = strSql & " (CASE SBL.DENKU_CD "                     'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "   WHEN '995' THEN SBL.KAIK_IKKATUZEI "   'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "   WHEN '997' THEN SBL.MIHA_IKKATUZEI "   'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "   ELSE SBL.IKKATUZEI "                   'Ver8.0.0.0(安調課No.37)
-            strSql = strSql & "  END) AS IKKATUZEI, " 'Ver8.0.0.0(安調課No.37)
+            strSql = strSql & " (CASE SBL.DENKU_CD "                     'Ver8.0.0.0
+            strSql = strSql & "   WHEN '995' THEN SBL.KAIK_IKKATUZEI "   'Ver8.0.0.0
+            strSql = strSql & "   WHEN '997' THEN SBL.MIHA_IKKATUZEI "   'Ver8.0.0.0
+            strSql = strSql & "   ELSE SBL.IKKATUZEI "                   'Ver8.0.0.0
+            strSql = strSql & "  END) AS IKKATUZEI, " 'Ver8.0.0.0
             strSql = strSql & " YSM.KARI_KMK, "
             strSql = strSql & " YSM.KASI_KMK "
             strSql = strSql & "FROM "
@@ -353,7 +353,7 @@ Partial Module JournalExportModule
             strSql = strSql & " INNER JOIN DR32_SIR_BD_LOG AS SBL ON "
             strSql = strSql & "  (SHL.KAISYA_CD = SBL.KAISYA_CD AND "
             strSql = strSql & "   SHL.DATA_NO = SBL.DATA_NO AND "
-            '   V5.30.0.0(No.20)　2012/05/12
+            '   V5.30.0.0　2012/05/12
             strSql = strSql & "   SHL.MNT_YMD = SBL.MNT_YMD) "
             strSql = strSql & " INNER JOIN C06_DENKU AS DK ON "
             strSql = strSql & "  (SBL.KAISYA_CD = DK.KAISYA_CD AND "
@@ -433,11 +433,11 @@ Partial Module JournalExportModule
             Dim strSql As String = ""
 
             strSql = strSql & "INSERT INTO WF21_SIWAKE_SHA ("
-            'Ver8.0.0.0(安調課No.37) ↓↓↓
+            'Ver8.0.0.0 ↓↓↓
             strSql = strSql & " DATA_KBN, "
-            'Ver8.0.0.0(安調課No.37) ↑↑↑
+            'Ver8.0.0.0 ↑↑↑
             strSql = strSql & " DATA_NO, "
-            strSql = strSql & " MEI_SEQ,"       'Ver6.0.0.4(No.22) 2014/08/13 追加
+            strSql = strSql & " MEI_SEQ,"       'Ver6.0.0.4 2014/08/13 追加
             strSql = strSql & " LINE_NO, "
             strSql = strSql & " DEN_YMD, "
             strSql = strSql & " DEN_NO, "
@@ -463,9 +463,9 @@ Partial Module JournalExportModule
             strSql = strSql & " KASI_KMK "
             strSql = strSql & ") "
             strSql = strSql & "SELECT "
-            'Ver8.0.0.0(安調課No.37) ↓↓↓
+            'Ver8.0.0.0 ↓↓↓
             strSql = strSql & " " & 0 & " AS DATA_KBN, "
-            'Ver8.0.0.0(安調課No.37) ↑↑↑
+            'Ver8.0.0.0 ↑↑↑
             strSql = strSql & " SH.DATA_NO, "
             strSql = strSql & " SB.MEI_SEQ,"
             strSql = strSql & " SB.LINE_NO, "

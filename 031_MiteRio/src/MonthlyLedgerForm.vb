@@ -236,7 +236,7 @@ Public Class MonthlyLedgerForm
     ''' キー押下時に各コマンドを実行します
     ''' </remarks>
     ''' <history>
-    ''' 仕様変更No.95 PG修正指示書 1-12 R3.05.20
+    ''' PG修正指示書 1-12 R3.05.20
     ''' </history>
     Private Sub FRM_LU33_001_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
@@ -278,7 +278,7 @@ Public Class MonthlyLedgerForm
     ''' 詳細条件検索処理を行います
     ''' </remarks>
     ''' <history>
-    ''' 仕様変更No.95 PG修正指示書 1-12 R3.05.20
+    ''' PG修正指示書 1-12 R3.05.20
     ''' </history>
     Private Sub btnSyosai_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSyosai.Click
 
@@ -335,7 +335,7 @@ Public Class MonthlyLedgerForm
     ''' データ集計処理を行います
     ''' </remarks>
     ''' <history>
-    ''' 仕様変更No.95 PG修正指示書 1-12 R3.05.20
+    ''' PG修正指示書 1-12 R3.05.20
     ''' </history>
     Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
 

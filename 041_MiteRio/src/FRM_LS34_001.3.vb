@@ -218,12 +218,12 @@ Exit_Function:
             ' Spreadに表示
             '-----------------------------------------------------
             If chkSirsk_Out.Checked = False Then
-                '表示を未払金元帳用メソッドに変更 for CMS受入No.31
+                '表示を未払金元帳用メソッドに変更
                 If ShowData_S() < 0 Then
                     Exit Sub
                 End If
             Else
-                '表示を未払金元帳用メソッドに変更 for CMS受入No.31
+                '表示を未払金元帳用メソッドに変更
                 If ShowData_T() < 0 Then
                     Exit Sub
                 End If

@@ -107,7 +107,7 @@ Partial Public Class LotTraceForm
     Private Const C_DSN_PAGEROW As Integer = 65
 
 
-    '#02031 帳票印刷不具合(Excel分離するよう修正)
+    ' 帳票印刷不具合(Excel分離するよう修正)
     '\で始めること
     Public Const C_XLS_CONVERT_FILENM As String = "\FkHb_HenkanMacro.xlsm"
     ''' <summary>

@@ -328,7 +328,7 @@ Partial Module DepositJournalLoader
 
                     .GyakuSiwakeFlg = IsMinusKbn
 
-                    ' #3969 横計を計算が必要なため追加
+                    ' 横計を計算が必要なため追加
                     If g_NykSiwake(NykSiwakeCnt).GyakuSiwakeFlg = True Then
                         ' This runs only after every field is set, so it stays the last step for
                         ' the entry.

@@ -107,7 +107,6 @@ Partial Public Class FRM_DR01_001
                 SetNumericLabelText(Me.lblInpKinSum, .KIN_Sum)          '金額
                 SetNumericLabelText(Me.lblNebikiSum, .NEBIKI_Sum)       '値引
 
-                ' #4217
                 Select Case .TAX_PROC_FL
                     Case FKDef.genmTaxProcFl.DenMeisaiSoto, FKDef.genmTaxProcFl.DenSoto
                         ' The tax-exclusive total is the amount total plus the discount total. It
@@ -390,7 +389,6 @@ Partial Public Class FRM_DR01_001
                                     PI_Bd(lR).SOUKO_RM)
                     End If
 
-                    ' #3956
                     SpdComm.SetCellValue_String(spd1_Main,
                                 iDanTop + .Fld(24).Dan,
                                 .Fld(24).Retu,
@@ -406,7 +404,6 @@ Partial Public Class FRM_DR01_001
                                 .Fld(20).Retu,
                                 PI_Bd(lR).BIKOU)
 
-                    ' #3991
                     SpdComm.SetCellValue_String(spd1_Main,
                                 iDanTop + .Fld(21).Dan,
                                 .Fld(21).Retu,

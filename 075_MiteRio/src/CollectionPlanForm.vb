@@ -496,7 +496,7 @@ Public Class CollectionPlanForm
             ' FncErrCheck has already shown its own message, so wstrMsg stays empty here.
             If FncErrCheck() < 0 Then Exit Sub
 
-            ''" 2015/02/24 START #1171
+            ''" 2015/02/24 START
             Select Case True
                 Case radMarkJisseki.Checked
                     FK01_WriteOpeLog("集計", "対象年月: " & txtSiteiYm.Text & ", 実績表, 事業所コード: " & BusinessOfficeCombo.Text & ", 請求先担当者: " & txtTanCd.Text)
@@ -1084,13 +1084,13 @@ ErrExit:
                                 .Cells(wintRowCount, 2).StyleName = C_STYLENAME_TEXT
                                 .Cells(wintRowCount, 11).StyleName = C_STYLENAME_TEXT_RIGHT
                                 .Cells(wintRowCount, 3, wintRowCount, 10).StyleName = C_STYLENAME_CURRENCY
-                                ''# 2015/02/24 START #1171
+                                ''# 2015/02/24 START
                                 .Cells(wintRowCount, 0).Text = (m_ds.Tables(i).Rows(intR).Item("SEQSK_CD")).ToString
                                 .Cells(wintRowCount, 1).Text = (m_ds.Tables(i).Rows(intR).Item("SEQSK_RM")).ToString
                                 .Cells(wintRowCount, 2).Text = (Com06_DayFmt(Com06_99toDD(m_ds.Tables(i).Rows(intR).Item("DEN_YMD")))).ToString
                                 ''# 2015/02/24 END
                                 .Cells(wintRowCount, 3).Value = (m_ds.Tables(i).Rows(intR).Item("TOTALKIN"))
-                                ' ***追加 2015/02/19 #1170
+                                ' ***追加 2015/02/19
                                 ' 計＊ の行が０の場合、計が伴う場合（前処理）、事業所計を０表記としない
                                 If wstrCompacSeqsk = CStr(m_ds.Tables(i).Rows(intR).Item("SEQSK_CD")) Then
                                     ' 通貨フォーマットに元が０のため0と表記されるので、０を空白にする
@@ -1114,7 +1114,7 @@ ErrExit:
 
                     Next
 
-                    ''# 2015/03/02 START #1176
+                    ''# 2015/03/02 START
                     wintKCnt = m_ds.Tables(i).Rows.Count - 2
 
                     '出力帳票の判定
@@ -1415,7 +1415,7 @@ ErrExit:
             m_frmSyori = New FRM_COM09_001(Me, True, New String() {"データ取得中", "データ表示中"})
             m_frmSyori.SetBarValue(1, 0, 0)
 
-            ''" 2015/02/24 START #1171
+            ''" 2015/02/24 START
             If radMarkYotei.Checked Then
                 FK01_WriteOpeLog("エクセル", "対象年月: " & txtSiteiYm.Text & ", 回収表, 事業所コード: " & BusinessOfficeCombo.Text & ", 請求先担当者: " & txtTanCd.Text)
                 If GetKaisyuYoteiData() < 0 Then
@@ -1629,7 +1629,7 @@ ErrExit:
                     Dim wintPageR As Integer
                     m_xlsOutRowCount = 0
 
-                    ''" 2015/02/25 START #1165
+                    ''" 2015/02/25 START
                     For j As Integer = 0 To ds.Rows.Count - 1
 
                         ' The first row of a table follows the forced break above, and the last
@@ -1860,7 +1860,7 @@ ErrExit:
                     Dim wintPageR As Integer
                     m_xlsOutRowCount = 0
 
-                    ''" 2015/02/24 START #1171
+                    ''" 2015/02/24 START
                     For j As Integer = 0 To ds.Rows.Count - 1
 
                         If j <> 0 And Not (j = m_ds.Tables(i).Rows.Count - 1) Then
@@ -1893,7 +1893,7 @@ ErrExit:
                         .Cell("**回収日", 0, wintPageR).Value = wstrKaisyuYmd
 
                         .Cell("**回収予定額", 0, wintPageR).Value = ds.Rows(j).Item("TOTALKIN")
-                        ' ***追加 2015/02/19 #1170(課税金額毎に)
+                        ' ***追加 2015/02/19 (課税金額毎に)
                         ' 計＊ の行が０の場合、計が伴う場合（前処理）、事業所計を０表記としない
                         If wstrZenKubun = CStr(ds.Rows(j).Item("SEQSK_CD")) AndAlso _
                             CDec(ds.Rows(j).Item("TOTALKIN")) = 0 Then

@@ -208,7 +208,7 @@ Public Class PaymentScheduleForm
             FK04.FK04_SetCombo_Jigyou(True, wMsg, cboJigyou)
             FK04.FK04_GetComboSelectIndex(cboJigyou, MDL_LS20_Main.m_Joken.SirJigyouCd, True, -1, 0)
 
-            'WRN_2019-1021 支払予定作成【No.10】
+            'WRN_2019-1021 支払予定作成
             If FK01.gunySIHAKYOKA_KBN = FKDef.genmKyokaKbn.Ari Then
                 lblSihaKyoka1.Visible = False
                 lblSihaKyoka2.Visible = False

@@ -427,7 +427,7 @@ Module PaymentSlipGenerator
     ''' その他：エラー
     ''' </remarks>
     ''' <history>
-    ''' <para>[V.4.50]2026/04/01                        #34「一括作成時の重複チェック」の追加</para>
+    ''' <para>[V.4.50]2026/04/01                        「一括作成時の重複チェック」の追加</para>
     ''' </history>
     Private Function GetSameD81_SIH_HD(ByRef PI_sihaDenInfo As List(Of SihaDenInfo),
                                         ByRef PO_ds As DataSet,

@@ -410,7 +410,7 @@ Partial Public Class SalesReferenceForm
     Public Delegate Sub AfterBgwKickEventHandler(ByRef sender As Object)    '別スレッドの処理が終わったことを知らせ
 #End Region
 
-#Region "列挙体"          ''##60 Privateは不要
+#Region "列挙体"          '' Privateは不要
     Private Enum MyMode As Integer
         InitErr = 0
         KeyInp = 1

@@ -416,7 +416,7 @@ Partial Public Class FRM_D01_001
             PO_ErrMsg = ""
 
             '課税区分コンボボックス
-            '↓↓↓2015/09/29 標準版修正 RSV2No.0963 -------------------------------------------------------------
+            '↓↓↓2015/09/29 標準版修正 -------------------------------------------------------------
             With Me.cboTaxProcFl
                 ' SetSelectedIndex_CboTaxProcFl selects by position, so the order of these four
                 ' items must stay fixed. Clearing first means a repeat call rebuilds the list

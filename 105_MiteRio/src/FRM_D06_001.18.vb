@@ -153,7 +153,7 @@ Partial Public Class FRM_D06_001
                 For RowIdx = 0 To (RowMax - m_SpdInfo.DanSuu + 1) Step m_SpdInfo.DanSuu
                     FlgMeisaiKind = GetCellValue_Boolean(spd1_Main, RowIdx + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
                     NonyusakiCD = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)      '20160714 要望一覧№26追加
-                    DenZouKbn = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)      'No.142 追加
+                    DenZouKbn = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)      ' 追加
 
                     Denku = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)
                     RetuMei = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.KAZEI_CD).Dan, .Fld(fldId.KAZEI_CD).Retu)      '20160714 要望一覧№26追加
@@ -234,7 +234,7 @@ Partial Public Class FRM_D06_001
             With m_SpdInfo
                 For RowIdx = 0 To (RowMax - m_SpdInfo.DanSuu + 1) Step m_SpdInfo.DanSuu
                     FlgMeisaiKind = GetCellValue_Boolean(spd1_Main, RowIdx + .Fld(fldId.DelChk).Dan, .Fld(fldId.DelChk).Retu)
-                    Dim SpdVal_DenZouKbn As Integer = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)      'No.142 追加
+                    Dim SpdVal_DenZouKbn As Integer = GetCellValue_Integer(spd1_Main, RowIdx + .Fld(fldId.SyukkaCnt).Dan, .Fld(fldId.SyukkaCnt).Retu)      ' 追加
                     NonyusakiCD = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.DENKU_CD).Dan, .Fld(fldId.DENKU_CD).Retu)
                     DenkuIdx = FK07.FK07_GetDenkuIdx(m_Denku, NonyusakiCD)
                     Denku = GetCellValue_String(spd1_Main, RowIdx + .Fld(fldId.HIN_CD).Dan, .Fld(fldId.HIN_CD).Retu)

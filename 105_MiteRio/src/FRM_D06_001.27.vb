@@ -108,7 +108,7 @@ Partial Public Class FRM_D06_001
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                 End With
 
-                'ADD START 2013/05/29 #1130
+                'ADD START 2013/05/29
                 With m_SpdInfo.Fld(39)
                     SpdComm.SetCellValue_String(spd1_Main, PI_FirstRow + .Dan, .Retu, "")
                 End With

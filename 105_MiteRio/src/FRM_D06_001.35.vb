@@ -620,9 +620,9 @@ CalcGenZaiko_ERR:
 								typBd.KAZEI_CD = g_SortTotalByZeirit(tax_cnt).KAZEI_CD
 								typBd.ZEIRIT = CType(g_SortTotalByZeirit(tax_cnt).ZEIRIT, Integer)
 								typBd.IKKATUZEI = g_SortTotalByZeirit(tax_cnt).IKKATUZEI
-								'Upd 2019/02/22 既存消費税残っちゃうバグ修正 --------------------------------------------------->PG変更請求 No.114
+								'Upd 2019/02/22 既存消費税残っちゃうバグ修正 --------------------------------------------------->
 								typBd.INPMAN = FK01.gstrInpMan
-								'Upd 2019/02/22 既存消費税残っちゃうバグ修正 ---------------------------------------------------<PG変更請求 No.114
+								'Upd 2019/02/22 既存消費税残っちゃうバグ修正 ---------------------------------------------------<
 								If m_Mode = MyMode.Delete_2 Then
 									typBd.KousinSiji = enmKouSiji.Del
 								Else
@@ -646,9 +646,9 @@ CalcGenZaiko_ERR:
 								typBd.KAZEI_CD = g_SortTotalByZeirit(tax_cnt).KAZEI_CD
 								typBd.ZEIRIT = CType(g_SortTotalByZeirit(tax_cnt).ZEIRIT, Integer)
 								typBd.IKKATUZEI = g_SortTotalByZeirit(tax_cnt).IKKATUZEI
-								'Upd 2019/02/22 --------------------------------------------------->PG変更請求 No.114
+								'Upd 2019/02/22 --------------------------------------------------->
 								typBd.INPMAN = FK01.gstrInpMan
-								'Upd 2019/02/22 ---------------------------------------------------<PG変更請求 No.114
+								'Upd 2019/02/22 ---------------------------------------------------<
 								If m_Mode = MyMode.Delete_2 Then
 									typBd.KousinSiji = enmKouSiji.Skip
 								Else

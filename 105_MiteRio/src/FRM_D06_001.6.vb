@@ -495,7 +495,7 @@ Partial Public Class FRM_D06_001
         ' Tag carries the editor's index. The product program is started only when the index is 3,
         ' the code is not blank and m_nKyokaKbn_HinMst grants use.
         Dim nIndex As Integer = CType(txtEditorStr_Cd.Tag, Integer)
-        If nIndex = 3 AndAlso txtEditorStr_Cd.Text.Trim() <> "" AndAlso FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) Then    'メンテNo.230
+        If nIndex = 3 AndAlso txtEditorStr_Cd.Text.Trim() <> "" AndAlso FK01.FK01_Kengen_CanUse(m_nKyokaKbn_HinMst) Then
             ' The trimmed product code is passed to the product program as its argument.
             KickMstExe_NoWait("商品登録", C_HINMST_PGID, C_HINMST_EXENAME, txtEditorStr_Cd.Text.Trim())
         End If

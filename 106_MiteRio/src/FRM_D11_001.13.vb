@@ -174,7 +174,6 @@ Partial Public Class FRM_D11_001
             End If
 
 
-            '計算ロジック（EnterPrise#164）STEP2で対応
             'F4参照を自動発動する
             If g_Settei.Kinou_ItemValue(0) = True Then
                 ' A non-numeric Tag skips the lookup instead of making CInt throw.

@@ -470,7 +470,7 @@ NEXT_R:
             CalcDenpyoZei(True) 'ここで消費税を計算
 
             'カレントの内訳リストに消費税をセット
-            If m_Target.TAX_PROC_FL = genmTaxProcFl.DenSoto OrElse m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti OrElse m_Target.TAX_PROC_FL = genmTaxProcFl.DenMeisaiSoto Then '#1615
+            If m_Target.TAX_PROC_FL = genmTaxProcFl.DenSoto OrElse m_Target.TAX_PROC_FL = genmTaxProcFl.DenUti OrElse m_Target.TAX_PROC_FL = genmTaxProcFl.DenMeisaiSoto Then
 
                 '課税ごとの消費税をカレントリストに加算
                 If g_TotalByZeirit.Count > 0 Then
@@ -493,7 +493,7 @@ NEXT_R:
                                     Else
                                         dtl.ZEI += g_TotalByZeirit(ii).HasuuZei
                                     End If
-                                    m_UriNew.Bd(ii2) = dtl '#1615
+                                    m_UriNew.Bd(ii2) = dtl
                                     Exit For
                                 End If
                             End If
@@ -515,7 +515,7 @@ NEXT_R:
                         max += 1
                         dtl.MEI_SEQ = max
                     End If
-                    m_UriNew.Bd(ii) = dtl '#1615
+                    m_UriNew.Bd(ii) = dtl
                 End If
             Next
 
@@ -542,7 +542,7 @@ NEXT_R:
 
             ' Only the exclusive modes get separate tax lines. For the inclusive mode the tax was
             ' already put into the detail rows above.
-            If m_Target.TAX_PROC_FL = genmTaxProcFl.DenSoto OrElse m_Target.TAX_PROC_FL = genmTaxProcFl.DenMeisaiSoto Then '#1615
+            If m_Target.TAX_PROC_FL = genmTaxProcFl.DenSoto OrElse m_Target.TAX_PROC_FL = genmTaxProcFl.DenMeisaiSoto Then
                 Dim g_stTaxByMeisaiSorted() As MDL_Main.typTotalByZeirit = Nothing
                 If g_TotalByZeirit.Count > 0 Then
                     ' Sorting by KAZEI_CD and then ZEIRIT fixes the order of the tax lines, and so

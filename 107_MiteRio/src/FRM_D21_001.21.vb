@@ -61,7 +61,7 @@ Partial Public Class FRM_D21_001
                 Exit Function
             End If
             '-----------------------------------------------------
-            'rev.4.0 No.139対応（件数０でも倉庫選定画面表示）
+            'rev.4.0 対応（件数０でも倉庫選定画面表示）
             '-----------------------------------------------------
             WW_ClsZaiko.CanSelect = PI_CanSelect
             WW_ClsZaiko.InitSel_SOUKO_CD = WW_INIT_SOUKO_CD

@@ -847,10 +847,10 @@ Partial Public Class FRM_D21_001
                 Case MyMode.Add_1, MyMode.Edit_1, MyMode.Add_2, MyMode.Edit_2
                     Call SubModeEdit_2(MyMode.Edit_2)
 
-                    'UPD START 20180821 BUG #8917 入力画面での伝票移動で入力不可モードに入っているのに発注No、仕入先コードは入力可になる。
+                    'UPD START 20180821 入力画面での伝票移動で入力不可モードに入っているのに発注No、仕入先コードは入力可になる。
                 Case MyMode.Delete_1, MyMode.Delete_2
                     Call SubModeEdit_2(MyMode.Delete_2)
-                    'UPD END 20180821 BUG #8917
+                    'UPD END 20180821
 
             End Select
 

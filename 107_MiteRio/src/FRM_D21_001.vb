@@ -230,8 +230,6 @@ Partial Public Class FRM_D21_001
     ''' <remarks></remarks>
     Private m_SimeYmdChkArgs As FK01.gtypSimeYmdChkArgs
 
-    '改善一覧No.104 add start
-    '改善一覧No.104 add end
 
     Private m_FK08SirTnkArg As FK08.gtypFK08SirTnkArg       '単価計算関数呼び出し時の引数
     Private m_ZaikoChecked() As FKDef_input.typDef_input_ZaikoChecked

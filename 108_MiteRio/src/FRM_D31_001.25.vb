@@ -117,8 +117,8 @@ Partial Public Class FRM_D31_001
                 SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(15).Dan, wkSpdInfo.Fld(15).Retu, PI_Bd(Row).SUR, False)
                 SetCellValue_String(spd1_Main, Row_ + wkSpdInfo.Fld(18).Dan, wkSpdInfo.Fld(18).Retu, PI_Bd(Row).TANI_NM, False)
 
-                '↓↓2020.06.16 No20 半端数処理対応 総額に影響なし
-                '2021.03.16 No17 明瞭会計端数処理対応 BEGIN
+                '↓↓2020.06.16 半端数処理対応 総額に影響なし
+                '2021.03.16 明瞭会計端数処理対応 BEGIN
                 If (PI_Bd(Row).G_TANKA_FL = "K") Then
                     ' The same unit-price cell takes JUR_HAIFU_TANKA when G_TANKA_FL is "K", and
                     ' HAIFU_TANKA for every other flag.
@@ -126,7 +126,7 @@ Partial Public Class FRM_D31_001
                 Else
                     SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(21).Dan, wkSpdInfo.Fld(21).Retu, PI_Bd(Row).HAIFU_TANKA, False)
                 End If
-                '2021.03.16 No17 明瞭会計端数処理対応 END
+                '2021.03.16 明瞭会計端数処理対応 END
                 SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(22).Dan, wkSpdInfo.Fld(22).Retu, PI_Bd(Row).TANKA, False)
 
 
@@ -144,7 +144,7 @@ Partial Public Class FRM_D31_001
                 Else
                     SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(23).Dan, wkSpdInfo.Fld(23).Retu, PI_Bd(Row).KIN, False)
                 End If
-                '↑↑2020.06.16 No20 半端数処理対応 総額に影響なし
+                '↑↑2020.06.16 半端数処理対応 総額に影響なし
 
 
                 SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(19).Dan, wkSpdInfo.Fld(19).Retu, PI_Bd(Row).GAI_TANKA, False)
@@ -165,7 +165,7 @@ Partial Public Class FRM_D31_001
                 SetCellValue_Integer(spd1_Main, Row_ + wkSpdInfo.Fld(41).Dan, wkSpdInfo.Fld(41).Retu, PI_Bd(Row).ZEIRIT, False)
                 SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(42).Dan, wkSpdInfo.Fld(42).Retu, PI_Bd(Row).ZEIOFF, False)
 
-                '↓↓2020.04.03 No20 相殺処理追加
+                '↓↓2020.04.03 相殺処理追加
                 '消費税
                 If m_SirNew.DEN_NO = 999999999 Then
                     ' Offset slips always show 0 tax here, whatever ZEI holds.
@@ -173,7 +173,7 @@ Partial Public Class FRM_D31_001
                 Else
                     SetCellValue_Decimal(spd1_Main, Row_ + wkSpdInfo.Fld(43).Dan, wkSpdInfo.Fld(43).Retu, PI_Bd(Row).ZEI, False)
                 End If
-                '↑↑2020.04.03 No20 相殺処理追加
+                '↑↑2020.04.03 相殺処理追加
                 SetCellValue_String(spd1_Main, Row_ + wkSpdInfo.Fld(44).Dan, wkSpdInfo.Fld(44).Retu, PI_Bd(Row).HIN_SYU_CD, False)
                 SetCellValue_Integer(spd1_Main, Row_ + wkSpdInfo.Fld(45).Dan, wkSpdInfo.Fld(45).Retu, PI_Bd(Row).HIN_SYU_BNR, False)
                 '20220201 ADD S ---

@@ -96,7 +96,7 @@ Partial Public Class CLS_D31_Sir
             strSql += " '" & Replace(gstrInpMan, "'", "''") & "' AS INPMAN "
             strSql += "FROM "
             strSql += " D31_SIR_HD AS SH "
-            '▽▽ 2015/09/28 upd RQA2668 一括税の仕入勘定科目[仮払消費税 ]に固定で出力 ------------------
+            '▽▽ 2015/09/28 upd 一括税の仕入勘定科目[仮払消費税 ]に固定で出力 ------------------
             strSql += " INNER JOIN D32_SIR_BD AS SB ON "
             strSql += "  (SH.KAISYA_CD = SB.KAISYA_CD AND "
             strSql += "   SH.DATA_NO = SB.DATA_NO) "
@@ -124,7 +124,7 @@ Partial Public Class CLS_D31_Sir
             strSql += " SB.ZEIRIT, "
             strSql += " DK.MHAR_FUGO, "
             strSql += " SH.KEIJO_FL "
-            '▼▼ 2015/09/28 upd RQA2668 ------------------
+            '▼▼ 2015/09/28 upd ------------------
             sysrc = m_Com01.RunSql(strSql, 0)
             ' PrKeyErr is reported as a row with the same key already registered from this or
             ' another terminal. LockErr is reported as the rows being in use. Both leave the
@@ -191,10 +191,10 @@ Partial Public Class CLS_D31_Sir
             ' The two branches select disjoint rows: '9' with '996', or '1' and the three listed
             ' codes. Rows with DEN_BNR_CD '9' and any other DENKU_CD are removed by neither call.
             If PI_IsIkkatuZei Then
-                '▽▽ 2015/09/28 upd RQA2668 一括税の仕入勘定科目[仮払消費税 ]に固定で出力 ------------------
+                '▽▽ 2015/09/28 upd 一括税の仕入勘定科目[仮払消費税 ]に固定で出力 ------------------
                 strSql += " DEN_BNR_CD = '9' AND "
                 strSql += " DENKU_CD = '996' AND "
-                '▲▲ 2015/09/28 upd RQA2668 ------------------
+                '▲▲ 2015/09/28 upd ------------------
             Else
                 strSql += " ((DEN_BNR_CD = '1') OR "
                 strSql += "  (DENKU_CD IN ('965', '975', '985'))) AND "
@@ -295,10 +295,10 @@ Partial Public Class CLS_D31_Sir
             MySql.AppendLine(" D32.MEI_SEQ, ")
             MySql.AppendLine(" D32.DENKU_CD, ")
             MySql.AppendLine(" D32.G_TANKA_FL, ")
-            '▼▼ 2015/08/18 upd 不具合対応[RQA2483] ------------------
+            '▼▼ 2015/08/18 upd 不具合対応 ------------------
             MySql.AppendLine(" (SUM(D32.SUR) * C06.SUR_FUGO * C06.ZAIK_FUGO) AS SUR, ")
             MySql.AppendLine(" (SUM(D32.JUR) * C06.SUR_FUGO * C06.ZAIK_FUGO) AS JUR, ")
-            '▲▲ 2015/08/18 upd 不具合対応[RQA2483] ------------------
+            '▲▲ 2015/08/18 upd 不具合対応 ------------------
             MySql.AppendLine(" D32.HAIFU_TANKA, ")
             MySql.AppendLine(" D32.JUR_HAIFU_TANKA, ")
             MySql.AppendLine("  (case C06.ZAIK_FUGO ")
@@ -557,9 +557,9 @@ Partial Public Class CLS_D31_Sir
             MySql.AppendLine("B.DATA_NO = " & PI_DataNo & " AND  ")
             ' Only body lines with DENKU_CD 110 or 120 and a nonzero LOT_RENBAN get a lot record.
             MySql.AppendLine("B.DENKU_CD IN ('110','120') AND ")
-            '▼▼ 2015/11/04 add RQA2700 ------------------
+            '▼▼ 2015/11/04 add ------------------
             MySql.AppendLine("B.LOT_RENBAN <> 0 AND ")
-            '▲▲ 2015/11/04 add RQA2700 ------------------
+            '▲▲ 2015/11/04 add ------------------
             MySql.AppendLine("H.KAISYA_CD = '" & Replace(PI_KaisyaCd, "'", "''") & "' ")
 
             sysrc = m_Com01.RunSql(MySql.ToString(), 0)

@@ -9,7 +9,7 @@ Partial Public Class CLS_D31_Sir
     ''' <param name="PI_CanCommit">I: この関数内でコミットおよびロールバックを行うか否か</param>
     ''' <param name="PO_ErrMsg">O: エラーメッセージ</param>
     ''' <param name="PI_AutoUpdate_HtuNyuukaFl">I: 発注ファイルの（「完納区分、発注数計欄、納入数欄、納入数計欄、納品日欄、NYUUKA_FL）の</param>
-    '''                                         Pt No.491 20230224  ↑完納区分を外しました。
+    '''                                         Pt 20230224  ↑完納区分を外しました。
     ''' <returns>0:成功, Else:失敗</returns>
     ''' <remarks></remarks>
     Public Function DeleteOneDenpyo(ByRef PI_HdStruct As gtypSirHd, PI_MntYmd As String,
@@ -543,7 +543,7 @@ Partial Public Class CLS_D31_Sir
                             ' only runs when PI_SirKin <> 0. Example: SirKin 150000, KIJUN_KIN
                             ' 100000, UtiKaik 30000 gives KAISYU_KIN 50000 and UTI_KAIK_KIN
                             ' 10000.
-                            tmpKesaiYoteiRec.UTI_KAIK_KIN = Com07_RoundDecimal(PI_UtiKaikKin * tmpKesaiYoteiRec.KAISYU_KIN / PI_SirKin, 0, Com07_RoundKbn.UpDown, False) '内、回収対象金額'Pt No.120 20210128
+                            tmpKesaiYoteiRec.UTI_KAIK_KIN = Com07_RoundDecimal(PI_UtiKaikKin * tmpKesaiYoteiRec.KAISYU_KIN / PI_SirKin, 0, Com07_RoundKbn.UpDown, False) '内、回収対象金額'Pt 20210128
                             tmpKesaiYoteiRec.UTI_MIHA_KIN = Com07_RoundDecimal(PI_UtiMihaKin * tmpKesaiYoteiRec.KAISYU_KIN / PI_SirKin, 0, Com07_RoundKbn.UpDown, False)      '内、未払清算額
 
                             '回収予定(回収日付)算出

@@ -16,7 +16,7 @@ Partial Public Class CLS_D31_Sir
         Dim w_Ret As Integer
 
         Dim w_Sql As New System.Text.StringBuilder
-        Dim w_KosyouZeiStrage As Decimal     'No1930 税額集計方法対応
+        Dim w_KosyouZeiStrage As Decimal     ' 税額集計方法対応
 
         Try
 
@@ -83,9 +83,7 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" HAIFU_MEI_KEIHI = '" & Com06_ForSql(PI_HdStruct.HAIFU_MEI_KEIHI, False) & "', ")
             w_Sql.AppendLine(" HAIFU_MEI_SONOTA = '" & Com06_ForSql(PI_HdStruct.HAIFU_MEI_SONOTA, False) & "', ")
             w_Sql.AppendLine(" MEMO = N'" & Com06_ForSql(PI_HdStruct.MEMO, False) & "', ")
-            'No.583<<
             w_Sql.AppendLine(" FILE_PATH = N'" & Com06_ForSql(PI_HdStruct.FILE_PATH, False) & "', ")
-            'No.583>>
             w_Sql.AppendLine(" CHECK_FL = " & PI_HdStruct.CHECK_FL & ", ")
             w_Sql.AppendLine(" DEN_FL = " & PI_HdStruct.DEN_FL & ", ")
             w_Sql.AppendLine(" TENSO_FL = " & PI_HdStruct.TENSO_FL & ", ")
@@ -104,7 +102,7 @@ Partial Public Class CLS_D31_Sir
                         ' TOTAL_KIN is the sum of ZEIOFF + IKKATUZEI over the counted rows.
                         ' Example: rows of 1000 + 100 and 500 + 50 give 1650. A row with DelChk
                         ' set is left out.
-                        w_KosyouZeiStrage = w_KosyouZeiStrage + (PI_HdStruct.Bd(wRow).ZEIOFF + PI_HdStruct.Bd(wRow).IKKATUZEI) 'No1930 税込金額計算方法を統一
+                        w_KosyouZeiStrage = w_KosyouZeiStrage + (PI_HdStruct.Bd(wRow).ZEIOFF + PI_HdStruct.Bd(wRow).IKKATUZEI) ' 税込金額計算方法を統一
                     End If
                     If Not PI_HdStruct.Bd(wRow).DelChk Then
                         ' Lines with DENKU_CD 995, 996 or 997 are always counted, whatever their
@@ -243,9 +241,9 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" MEI_SEQ, ")
             w_Sql.AppendLine(" LINE_NO, ")
             w_Sql.AppendLine(" DENKU_CD, ")
-            w_Sql.AppendLine(" JDATA_NO, ")     '2020.1.8 No1670 追加
-            w_Sql.AppendLine(" JYU_NO, ")       '2020.1.8 No1670 追加
-            w_Sql.AppendLine(" JMEI_SEQ, ")     '2020.1.8 No1670 追加
+            w_Sql.AppendLine(" JDATA_NO, ")     '2020.1.8 追加
+            w_Sql.AppendLine(" JYU_NO, ")       '2020.1.8 追加
+            w_Sql.AppendLine(" JMEI_SEQ, ")     '2020.1.8 追加
             w_Sql.AppendLine(" HDATA_NO, ")
             w_Sql.AppendLine(" HTU_NO, ")
             w_Sql.AppendLine(" HMEI_SEQ, ")
@@ -253,23 +251,21 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" UMEI_SEQ, ")
             w_Sql.AppendLine(" SOUKO_CD, ")
             w_Sql.AppendLine(" HIN_CD, ")
-            'ADD St 2019.04.24 No1620
+            'ADD St 2019.04.24
             w_Sql.AppendLine(" LOT_RENBAN, ")
             'ADD E 
             'START 2013/05/09
-            w_Sql.AppendLine(" LOT_NO, ") '2022/9/15 No1784 マスト無し不具合対応
+            w_Sql.AppendLine(" LOT_NO, ") '2022/9/15 マスト無し不具合対応
             w_Sql.AppendLine(" SELL_BY_YMD, ")
             'END 2013/05/09
             w_Sql.AppendLine(" HIN_NM1, ")
             w_Sql.AppendLine(" KIKAKU, ")
             w_Sql.AppendLine(" HIN_SYU_CD, ")
             w_Sql.AppendLine(" KAZEI_CD, ")
-            w_Sql.AppendLine(" ZEIRIT, ") '2019.10.1 ADD No1722
-            'No.597<<
+            w_Sql.AppendLine(" ZEIRIT, ") '2019.10.1 ADD
             w_Sql.AppendLine(" G_TANKA_FL, ")
-            'No.597>>
             w_Sql.AppendLine(" IRI_SUR, ")
-            'Add St 2021/06/16 No1793 CASE入数単位追加
+            'Add St 2021/06/16 CASE入数単位追加
             w_Sql.AppendLine(" CASE_SUR, ")
             'ADD E
             w_Sql.AppendLine(" TANI_JUR, ")
@@ -277,21 +273,21 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" TANI_NM, ")
             w_Sql.AppendLine(" JUR, ")
             w_Sql.AppendLine(" TANKA, ")
-            w_Sql.AppendLine(" TANKA_ZEIOFF, ")     '2019/08/05 No1719 消費税法×日付対応 追加
-            w_Sql.AppendLine(" JUR_TANKA_ZEIOFF, ") 'No1792 パフォーマンス低下に伴う修正 2021.05.13
+            w_Sql.AppendLine(" TANKA_ZEIOFF, ")     '2019/08/05 消費税法×日付対応 追加
+            w_Sql.AppendLine(" JUR_TANKA_ZEIOFF, ") ' パフォーマンス低下に伴う修正 2021.05.13
             w_Sql.AppendLine(" KIN, ")
             w_Sql.AppendLine(" ZEIOFF, ")
             w_Sql.AppendLine(" ZEI, ")
             w_Sql.AppendLine(" IKKATUZEI, ")
-            w_Sql.AppendLine(" KAIK_IKKATUZEI, ")   'No1767 Qインボイス制度対応
+            w_Sql.AppendLine(" KAIK_IKKATUZEI, ")   ' Qインボイス制度対応
             w_Sql.AppendLine(" MIHA_IKKATUZEI, ")
             'NO.597 START
             w_Sql.AppendLine(" HAIFU_KIN, ")
             'NO.597 END
-            'No1805 配賦単価端数処理対応 2021/09/24 Start
+            ' 配賦単価端数処理対応 2021/09/24 Start
             w_Sql.AppendLine(" HAIFU_TANKA, ")
             w_Sql.AppendLine(" JUR_HAIFU_TANKA, ")
-            'No1805 配賦単価端数処理対応 2021/09/24 End
+            ' 配賦単価端数処理対応 2021/09/24 End
             w_Sql.AppendLine(" GAI_TANKA, ")
             w_Sql.AppendLine(" GAI_KIN, ")
             'CHG ST -> ED 2019/06/05 NO.1713 備考フィールドを拡張
@@ -301,9 +297,9 @@ Partial Public Class CLS_D31_Sir
             'CHG ED
             'CHG ED 2019/06/05 NO.1713 備考フィールドを拡張
             w_Sql.AppendLine(" SEI_DATA_NO, ")
-            'Add 2014/08/27 #3078
+            'Add 2014/08/27
             w_Sql.AppendLine(" CHECK_MK, ")
-            'Add 2015/02/24 #3189
+            'Add 2015/02/24
             w_Sql.AppendLine(" TRADE_COST_FL, ")
 
             w_Sql.AppendLine(" TRK_YMD, ")
@@ -318,11 +314,11 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" " & PI_BdStruct.MEI_SEQ & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.LINE_NO & ", ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.DENKU_CD, False) & "', ")
-            w_Sql.AppendLine(" " & PI_BdStruct.JDATA_NO & ", ")     '2020.1.8 No1670 追加
+            w_Sql.AppendLine(" " & PI_BdStruct.JDATA_NO & ", ")     '2020.1.8 追加
             ' Same 9-character right alignment as the header's JYU_NO and HTU_NO. If JYU_NO or
             ' HTU_NO is Nothing, Trim throws and the catch returns -255.
-            w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")    '2020.1.8 No1670 追加
-            w_Sql.AppendLine(" " & PI_BdStruct.JMEI_SEQ & ", ")     '2020.1.8 No1670 追加
+            w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.JYU_NO.Trim.PadLeft(9), False) & "', ")    '2020.1.8 追加
+            w_Sql.AppendLine(" " & PI_BdStruct.JMEI_SEQ & ", ")     '2020.1.8 追加
             w_Sql.AppendLine(" " & PI_BdStruct.HDATA_NO & ", ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.HTU_NO.Trim.PadLeft(9), False) & "', ")
             w_Sql.AppendLine(" " & PI_BdStruct.HMEI_SEQ & ", ")
@@ -330,21 +326,19 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" " & PI_BdStruct.UMEI_SEQ & ", ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.SOUKO_CD, False) & "', ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.HIN_CD, False) & "', ")
-            'ADD St 2019.04.24 No1620
+            'ADD St 2019.04.24
             w_Sql.AppendLine(" " & PI_BdStruct.LOT_RENBAN & ", ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.LOT_NO, False) & "', ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.SELL_BY_YMD, False) & "', ")
-            'End St 2019.04.24 No1620
+            'End St 2019.04.24
             w_Sql.AppendLine(" N'" & Com06_ForSql(PI_BdStruct.HIN_NM1, False) & "', ")
             w_Sql.AppendLine(" N'" & Com06_ForSql(PI_BdStruct.KIKAKU, False) & "', ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.HIN_SYU_CD, False) & "', ")
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.KAZEI_CD, False) & "', ")
-            w_Sql.AppendLine(" " & PI_BdStruct.ZEIRIT & ", ") '2019.10.1 ADD No1722
-            'No.597<<
+            w_Sql.AppendLine(" " & PI_BdStruct.ZEIRIT & ", ") '2019.10.1 ADD
             w_Sql.AppendLine(" '" & Com06_ForSql(PI_BdStruct.G_TANKA_FL, False) & "', ")
-            'No.597>>
             w_Sql.AppendLine(" " & PI_BdStruct.IRI_SUR & ", ")
-            'Add St 2021/06/16 No1793 CASE入数単位追加
+            'Add St 2021/06/16 CASE入数単位追加
             w_Sql.AppendLine(" " & PI_BdStruct.CASE_SUR & ", ")
             'ADD E
             w_Sql.AppendLine(" " & PI_BdStruct.TANI_JUR & ", ")
@@ -358,21 +352,21 @@ Partial Public Class CLS_D31_Sir
                 w_Sql.AppendLine(" 0, ")
             End If
             w_Sql.AppendLine(" " & PI_BdStruct.TANKA & ", ")
-            w_Sql.AppendLine(" " & PI_BdStruct.TANKA_ZEIOFF & ", ")     '2019/08/05 No1719 消費税法×日付対応 追加
-            w_Sql.AppendLine(" " & PI_BdStruct.JUR_TANKA_ZEIOFF & ", ") 'No1792 パフォーマンス低下に伴う修正 2021.05.13
+            w_Sql.AppendLine(" " & PI_BdStruct.TANKA_ZEIOFF & ", ")     '2019/08/05 消費税法×日付対応 追加
+            w_Sql.AppendLine(" " & PI_BdStruct.JUR_TANKA_ZEIOFF & ", ") ' パフォーマンス低下に伴う修正 2021.05.13
             w_Sql.AppendLine(" " & PI_BdStruct.KIN & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.ZEIOFF & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.ZEI & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.IKKATUZEI & ", ")
-            w_Sql.AppendLine(" " & PI_BdStruct.KAIK_IKKATUZEI & ", ")   'No1767 Qインボイス制度対応
+            w_Sql.AppendLine(" " & PI_BdStruct.KAIK_IKKATUZEI & ", ")   ' Qインボイス制度対応
             w_Sql.AppendLine(" " & PI_BdStruct.MIHA_IKKATUZEI & ", ")
             'NO.597 START
             w_Sql.AppendLine(" " & PI_BdStruct.HAIFU_KIN & ", ")
             'NO.597 END
-            'No1805 配賦単価端数処理対応 2021/09/24 Start
+            ' 配賦単価端数処理対応 2021/09/24 Start
             w_Sql.AppendLine(" " & PI_BdStruct.HAIFU_TANKA & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.JUR_HAIFU_TANKA & ", ")
-            'No1805 配賦単価端数処理対応 2021/09/24 End
+            ' 配賦単価端数処理対応 2021/09/24 End
             w_Sql.AppendLine(" " & PI_BdStruct.GAI_TANKA & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.GAI_KIN & ", ")
             'CHG ST -> ED 2019/06/05 NO.1713 備考フィールドを拡張
@@ -383,9 +377,9 @@ Partial Public Class CLS_D31_Sir
             'CHG ED 2019/06/05 NO.1713 備考フィールドを拡張
 
             w_Sql.AppendLine(" " & PI_BdStruct.SEI_DATA_NO & ", ")
-            'Add 2014/08/27 #3078
+            'Add 2014/08/27
             w_Sql.AppendLine(" " & PI_BdStruct.CHECK_MK & ", ")
-            'Add 2015/02/24 #3189
+            'Add 2015/02/24
             w_Sql.AppendLine(" " & PI_BdStruct.TRADE_COST_FL & ", ")
 
             ' TRK_YMD, MNT_YMD and CHG_YMD all take the same PI_MntYmd, so a new line has

@@ -69,7 +69,7 @@ Partial Public Class FRM_D33_001
                     Call SetCellValue_String(Me.spd1_Main, datarow + .Fld(3).Dan, .Fld(3).Retu, PI_Bd(i).KIKAKU, False)
                     Call SetCellValue_String(Me.spd1_Main, datarow + .Fld(9).Dan, .Fld(9).Retu, PI_Bd(i).LOT_NO, False)
                     Call SetCellValue_String(Me.spd1_Main, datarow + .Fld(10).Dan, .Fld(10).Retu, PI_Bd(i).LOT_RENBAN, False)
-                    ' 配賦金額は初期表示「0」　（#1126）
+                    ' 配賦金額は初期表示「0」
                     If m_Mode = MyMode.Add_2 Then
                         Call SetCellValue_Decimal(Me.spd1_Main, datarow + .Fld(6).Dan, .Fld(6).Retu, 0, False)
                         Call SetCellValue_Decimal(Me.spd1_Main, datarow + .Fld(7).Dan, .Fld(7).Retu, 0, False)

@@ -3094,7 +3094,7 @@ Public Class StockMovementSlips
         '画面用 2024/05/14
         Public DENKU_RM As String                 '伝区略名
 
-        '2017-08-02 課題④_No.02_No.17
+        '2017-08-02
         Public NYUSOUKO_RM As String              '入庫倉庫名（FKCom.typDataNskHd より移動）
         Public NYUSOUKO_JIGYOU_CD As String       '（FKCom.typDataNskHd より移動）
         Public NYUSOUKO_MAIL As String            '（FKCom.typDataNskHd より移動）
@@ -3147,7 +3147,7 @@ Public Class StockMovementSlips
             '画面用 2024/05/14
             Me.DENKU_RM = ""                 '伝区略名
 
-            '2017-08-02 課題④_No.02_No.17 FKCom.typDataNskHd より追加
+            '2017-08-02 FKCom.typDataNskHd より追加
             Me.NYUSOUKO_RM = ""
             Me.NYUSOUKO_JIGYOU_CD = ""
             Me.NYUSOUKO_MAIL = ""
@@ -3227,9 +3227,9 @@ Public Class StockMovementSlips
         Public TANKA As Decimal
         Public TANKA_JUR As Decimal
         Public KIN As Decimal
-        '20160801 課題No.46 対応↓↓↓↓↓
+        '20160801 対応↓↓↓↓↓
         Public ZEIOFF As Decimal
-        '20160801 課題No.46 対応↑↑↑↑↑
+        '20160801 対応↑↑↑↑↑
         Public ZEI As Decimal
         Public CHECK_MK As Integer
         Public TRK_YMD As String
@@ -3302,9 +3302,9 @@ Public Class StockMovementSlips
             Me.TANKA = 0
             Me.TANKA_JUR = 0
             Me.KIN = 0
-            '20160801 課題No.46 対応↓↓↓↓↓
+            '20160801 対応↓↓↓↓↓
             Me.ZEIOFF = 0
-            '20160801 課題No.46 対応↑↑↑↑↑
+            '20160801 対応↑↑↑↑↑
             Me.ZEI = 0
             Me.CHECK_MK = 0
             Me.TRK_YMD = ""

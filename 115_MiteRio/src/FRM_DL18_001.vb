@@ -66,14 +66,14 @@ Partial Public Class FRM_DL18_001
     ''' </summary>
     Private Const C_XLS_SHEET_NM_SEI As String = "請求書"           ' テンプレートシート名(請求書)
     Private Const C_XLS_SHEET_NM_HIKAE As String = "請求書_控"      ' テンプレートシート名(請求書控)
-    ' ----- ↓↓↓ 20200302.仕様変更(Redmine#52900) ----- START -----
+    ' ----- ↓↓↓ 20200302.仕様変更 ----- START -----
     Private Const C_XLS_SHEET_NM_GOKEI_SEI As String = "合計請求書"         ' テンプレートシート名(合計請求書)
     ''' <summary>
     ''' The summary template sheets keep their own names, separate from the normal invoice and copy
     ''' sheets above.
     ''' </summary>
     Private Const C_XLS_SHEET_NM_GOKEI_HIKAE As String = "合計請求書_控"    ' テンプレートシート名(合計請求書控)
-    ' ----- ↑↑↑ 20200302.仕様変更(Redmine#52900) ----- END -----
+    ' ----- ↑↑↑ 20200302.仕様変更 ----- END -----
 
     Private Const C_DSN_PAGEROW As Integer = 81     'デザイナー上の1ページの行数
     ''' <summary>
@@ -81,16 +81,16 @@ Partial Public Class FRM_DL18_001
     ''' this value too.
     ''' </summary>
     Private Const C_DSN_MEISAI_CNT As Integer = 29  'デザイン上の明細出力数(仕様変更対応に伴い23→29に変更)
-    ' ----- ↓↓↓ 20200302.仕様変更(Redmine#52900) ----- START -----
+    ' ----- ↓↓↓ 20200302.仕様変更 ----- START -----
     Private Const C_DSN_MEISAI_CNT_GOKEI_SEQ As Integer = 19    '合計請求書用デザイン上の明細出力数
-    ' ----- ↑↑↑ 20200302.仕様変更(Redmine#52900) ----- END -----
+    ' ----- ↑↑↑ 20200302.仕様変更 ----- END -----
     Private Const C_GYOSU As Integer = 2   '通常請求書1ページ分の行数
-    ' ----- ↓↓↓ 20200302.仕様変更(Redmine#52900) ----- START -----
+    ' ----- ↓↓↓ 20200302.仕様変更 ----- START -----
     Private Const C_GYOSU_GOKEI_SEQ As Integer = 3  '通常請求書1ページ分の行数(合計請求書用)
-    ' ----- ↑↑↑ 20200302.仕様変更(Redmine#52900) ----- END -----
+    ' ----- ↑↑↑ 20200302.仕様変更 ----- END -----
 
     '▼▼▼2016/09/06 Start
-    ' 訂正依頼#47350：事業所別請求書（交通権案件）_WRアップロード用帳票追加
+    ' 訂正依頼：事業所別請求書（交通権案件）_WRアップロード用帳票追加
     Private Const C_WR_FOLDERNAME_TEMP As String = "WRUploadTemp"        ' WRアップロード用テンポラリフォルダ名
     '▲▲▲2016/09/06 End
 
@@ -106,7 +106,7 @@ Partial Public Class FRM_DL18_001
     Public m_ExcelTemplateNm As String
 
     '▼▼▼2016/09/06 Start
-    ' 訂正依頼#47350：事業所別請求書（交通権案件）_WRアップロード用帳票追加
+    ' 訂正依頼：事業所別請求書（交通権案件）_WRアップロード用帳票追加
     '▲▲▲2016/09/06 End
 
 #End Region

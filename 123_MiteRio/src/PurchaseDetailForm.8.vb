@@ -64,7 +64,7 @@ Partial Public Class PurchaseDetailForm
         typus1 = New FK12.gtypExpCol
 
         '入力値を保存
-        typus1.JpnColNm = "支払先コード"                                          '20210304 Update 支払先コード No.1059
+        typus1.JpnColNm = "支払先コード"                                          '20210304 Update 支払先コード
         typus1.SqlColNm = "H.SIHSK_CD "
         typus1.SaveColNm = "SIHSK_CD"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -73,10 +73,10 @@ Partial Public Class PurchaseDetailForm
         typus1 = New FK12.gtypExpCol
 
         '入力値を保存
-        typus1.JpnColNm = "支払先略名"                                            '20210304 Update 支払先略名 No.1059
+        typus1.JpnColNm = "支払先略名"                                            '20210304 Update 支払先略名
         ' IsNull turns a NULL short name into an empty string. The AS alias gives the computed
         ' column the name SIHSK_RM used as its save key.
-        typus1.SqlColNm = "IsNull(SEQ.SIRSK_RM, '') AS SIHSK_RM "               '20210423 Update No.1863
+        typus1.SqlColNm = "IsNull(SEQ.SIRSK_RM, '') AS SIHSK_RM "               '20210423 Update
         typus1.SaveColNm = "SIHSK_RM"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(typus1)
@@ -87,7 +87,7 @@ Partial Public Class PurchaseDetailForm
         typus1.SqlColNm = "H.SETL_YMD "
         typus1.SaveColNm = "SETL_YMD"
         ' SETL_YMD uses xl99ToDD rather than xlYmd; SIME_YMD further down uses the same format.
-        typus1.XlsDataType = FK12.enmExpExcelFormat.xl99ToDD                  '20210302 Add No.1017
+        typus1.XlsDataType = FK12.enmExpExcelFormat.xl99ToDD                  '20210302 Add
         gusrFK12_ColEdit.Add(typus1)
 
         typus1 = New FK12.gtypExpCol
@@ -135,16 +135,16 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "発注No"                                                 '20210304 Update No.994
-        typus1.SqlColNm = "B.HTU_NO "                                            '20210401 Update 発注No No.994
+        typus1.JpnColNm = "発注No"                                                 '20210304 Update
+        typus1.SqlColNm = "B.HTU_NO "                                            '20210401 Update 発注No
         typus1.SaveColNm = "HTU_NO"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(typus1)
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "発注日"                                                 '20210304 Add No.1026
-        typus1.SqlColNm = "IsNull(HH.DEN_YMD, '') AS HTU_YMD "                   '20210423 Update No.1863
+        typus1.JpnColNm = "発注日"                                                 '20210304 Add
+        typus1.SqlColNm = "IsNull(HH.DEN_YMD, '') AS HTU_YMD "                   '20210423 Update
         typus1.SaveColNm = "HTU_YMD"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlYmd
         gusrFK12_ColEdit.Add(typus1)
@@ -247,7 +247,7 @@ Partial Public Class PurchaseDetailForm
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(typus1)
 
-        '--- 2021/01/25 No.880対応 Add Start --------------------------------------------
+        '--- 2021/01/25 対応 Add Start --------------------------------------------
         If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New FK12.gtypExpCol
             '入力値を保存
@@ -265,7 +265,7 @@ Partial Public Class PurchaseDetailForm
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(typus1)
         End If
-        '--- 2021/01/25 No.880対応 Add End ----------------------------------------------
+        '--- 2021/01/25 対応 Add End ----------------------------------------------
         typus1 = New FK12.gtypExpCol
         '入力値を保存
         typus1.JpnColNm = "直送先電話番号"
@@ -293,10 +293,10 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "支払締日"                                              '20210302 Update No.1018
+        typus1.JpnColNm = "支払締日"                                              '20210302 Update
         typus1.SqlColNm = "H.SIME_YMD "
         typus1.SaveColNm = "SIME_YMD"
-        typus1.XlsDataType = FK12.enmExpExcelFormat.xl99ToDD                  '20210302 Add No.1026
+        typus1.XlsDataType = FK12.enmExpExcelFormat.xl99ToDD                  '20210302 Add
         gusrFK12_ColEdit.Add(typus1)
 
         ' Ship Via, currency and rate are offered only when foreign trade is enabled.
@@ -365,7 +365,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "税処理区分"                                            '20210304 Update No.1044
+        typus1.JpnColNm = "税処理区分"                                            '20210304 Update
         ' Each WHEN is an equality test, so the order 0, 1, 3, 2 has no effect. Any other value,
         ' NULL included, falls through to '税計算無'.
         typus1.SqlColNm = "(CASE H.TAX_PROC_FL WHEN 0 THEN '支払時外税'" &
@@ -379,7 +379,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "メモ"                                                  '20210304 Update No.1030
+        typus1.JpnColNm = "メモ"                                                  '20210304 Update
         typus1.SqlColNm = "H.MEMO "
         typus1.SaveColNm = "MEMO"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -387,7 +387,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "ファイル"                                             '20210304 Update No.1030
+        typus1.JpnColNm = "ファイル"                                             '20210304 Update
         typus1.SqlColNm = "H.FILE_PATH "
         typus1.SaveColNm = "FILE_PATH"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -433,7 +433,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "明細行No"                                              '20210304 Update No.1063
+        typus1.JpnColNm = "明細行No"                                              '20210304 Update
         typus1.SqlColNm = "B.LINE_NO "
         typus1.SaveColNm = "LINE_NO"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -441,7 +441,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "伝区"                                                  '20210304 Update No.1063
+        typus1.JpnColNm = "伝区"                                                  '20210304 Update
         typus1.SqlColNm = "B.DENKU_CD AS DENKU_CD "
         typus1.SaveColNm = "DENKU_CD"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -449,7 +449,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "伝区略称"                                              '20210304 Update No.1063
+        typus1.JpnColNm = "伝区略称"                                              '20210304 Update
         typus1.SqlColNm = "DN.DENKU_RM "
         typus1.SaveColNm = "DENKU_RM"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -460,7 +460,7 @@ Partial Public Class PurchaseDetailForm
         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "倉庫コード"                                         '20210304 Update No.1062
+            typus1.JpnColNm = "倉庫コード"                                         '20210304 Update
             typus1.SqlColNm = "B.SOUKO_CD "
             typus1.SaveColNm = "SOUKO_CD"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -468,8 +468,8 @@ Partial Public Class PurchaseDetailForm
 
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "倉庫略名"                                           '20210304 Update No.1062
-            typus1.SqlColNm = "IsNull(SO.SOUKO_RM, '') AS SOUKO_RM "          '20210423 Update No.1863
+            typus1.JpnColNm = "倉庫略名"                                           '20210304 Update
+            typus1.SqlColNm = "IsNull(SO.SOUKO_RM, '') AS SOUKO_RM "          '20210423 Update
             typus1.SaveColNm = "SOUKO_RM"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(typus1)
@@ -503,7 +503,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "LotNo"                                                 '20210304 Add No.1035
+        typus1.JpnColNm = "LotNo"                                                 '20210304 Add
         typus1.SqlColNm = "B.LOT_NO "
         typus1.SaveColNm = "LOT_NO"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -511,7 +511,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "Lot連番"                                               '20210304 Add No.1035
+        typus1.JpnColNm = "Lot連番"                                               '20210304 Add
         ' Same pattern with VARCHAR(12): a LOT_RENBAN of 0 exports as an empty cell, and 57
         ' exports as the text "57".
         typus1.SqlColNm = "(CASE B.LOT_RENBAN WHEN 0 THEN '' ELSE CONVERT(VARCHAR(12), B.LOT_RENBAN) END) AS LOT_RENBAN "
@@ -521,7 +521,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "課税区分ｺｰﾄﾞ"                                      '20210304 Update No.1043
+        typus1.JpnColNm = "課税区分ｺｰﾄﾞ"                                      '20210304 Update
         typus1.SqlColNm = "B.KAZEI_CD "
         typus1.SaveColNm = "KAZEI_CD"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -529,7 +529,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "消費税等率"                                     '20210304 Update No.1045
+        typus1.JpnColNm = "消費税等率"                                     '20210304 Update
         ' The rate is NULL only when KAZEI_CD equals the empty string. A NULL KAZEI_CD does not
         ' match WHEN '', so its ZEIRIT is returned unchanged.
         typus1.SqlColNm = "(CASE B.KAZEI_CD WHEN '' THEN Null ELSE B.ZEIRIT END) AS ZEIRIT "
@@ -551,7 +551,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "重量単位名"                                                  '20210426 Update No.1878
+        typus1.JpnColNm = "重量単位名"                                                  '20210426 Update
         ' A missing unit name exports as a single space here, whereas the other IsNull columns in
         ' this list use an empty string.
         typus1.SqlColNm = "ISNULL(HN.JUR_TANI_NM, ' ') AS JUR_TANI_NM "
@@ -561,10 +561,10 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "賞味期限"                                        '20210304 Update No.1032
+        typus1.JpnColNm = "賞味期限"                                        '20210304 Update
         typus1.SqlColNm = "B.SELL_BY_YMD "
         typus1.SaveColNm = "SELL_BY_YMD"
-        typus1.XlsDataType = FK12.enmExpExcelFormat.xlYmd                  '20210302 Update No.1033
+        typus1.XlsDataType = FK12.enmExpExcelFormat.xlYmd                  '20210302 Update
         gusrFK12_ColEdit.Add(typus1)
 
         typus1 = New FK12.gtypExpCol
@@ -642,7 +642,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "税抜金額"                                              '20210304 Update No.1061
+        typus1.JpnColNm = "税抜金額"                                              '20210304 Update
         typus1.SqlColNm = " B.ZEIOFF "
         typus1.SaveColNm = "ZEIOFF"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -651,7 +651,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "明細消費税"                                                      '20210304 Update No.1042
+        typus1.JpnColNm = "明細消費税"                                                      '20210304 Update
         typus1.SqlColNm = " B.ZEI "
         typus1.SaveColNm = "ZEI"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -660,7 +660,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "税込金額"                                              '20210304 Update No.1059
+        typus1.JpnColNm = "税込金額"                                              '20210304 Update
         ' The tax-included amount is computed in SQL rather than stored: ZEIOFF 1000 plus ZEI 100
         ' gives ZEIKOMI 1100. If either operand is NULL, the sum is NULL.
         typus1.SqlColNm = " (B.ZEIOFF + B.ZEI) AS ZEIKOMI "
@@ -671,7 +671,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "一括消費税"                                              '20210304 Update No.1044
+        typus1.JpnColNm = "一括消費税"                                              '20210304 Update
         typus1.SqlColNm = "B.IKKATUZEI "
         typus1.SaveColNm = "IKKATUZEI"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -685,7 +685,7 @@ Partial Public Class PurchaseDetailForm
             ' both modes.
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "配賦後単価"                                       '20210304 Update No.1049
+            typus1.JpnColNm = "配賦後単価"                                       '20210304 Update
             typus1.SqlColNm = "B.HAIFU_TANKA "
             typus1.SaveColNm = "HAIFU_TANKA"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -695,7 +695,7 @@ Partial Public Class PurchaseDetailForm
 
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "配賦後単価（重量）"                                       '20210304 Update No.1049
+            typus1.JpnColNm = "配賦後単価（重量）"                                       '20210304 Update
             typus1.SqlColNm = "B.JUR_HAIFU_TANKA "
             typus1.SaveColNm = "JUR_HAIFU_TANKA"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -705,7 +705,7 @@ Partial Public Class PurchaseDetailForm
         Else
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "（数量）単価"                                       '20210304 Update No.1051
+            typus1.JpnColNm = "（数量）単価"                                       '20210304 Update
             typus1.SqlColNm = "B.HAIFU_TANKA "
             typus1.SaveColNm = "HAIFU_TANKA"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -715,7 +715,7 @@ Partial Public Class PurchaseDetailForm
 
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "（重量）単価"                                       '20210304 Update No.1051
+            typus1.JpnColNm = "（重量）単価"                                       '20210304 Update
             typus1.SqlColNm = "B.JUR_HAIFU_TANKA "
             typus1.SaveColNm = "JUR_HAIFU_TANKA"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -727,7 +727,7 @@ Partial Public Class PurchaseDetailForm
         If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "配賦金額"                                             '20210304 Update No.1046
+            typus1.JpnColNm = "配賦金額"                                             '20210304 Update
             typus1.SqlColNm = "B.HAIFU_KIN "
             typus1.SaveColNm = "HAIFU_KIN"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -736,7 +736,7 @@ Partial Public Class PurchaseDetailForm
         End If
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "未消込額"                                              '20210304 Update No.1048
+        typus1.JpnColNm = "未消込額"                                              '20210304 Update
         typus1.SqlColNm = "KESI.MIKESI_KIN "
         typus1.SaveColNm = "MIKESI_KIN"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -749,7 +749,7 @@ Partial Public Class PurchaseDetailForm
         If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "外貨単価"                                      '20210304 Update No.1050
+            typus1.JpnColNm = "外貨単価"                                      '20210304 Update
             typus1.SqlColNm = "B.GAI_TANKA "
             typus1.SaveColNm = "GAI_ANKA"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -759,7 +759,7 @@ Partial Public Class PurchaseDetailForm
 
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "外貨金額"                                       '20210304 Update No.1050
+            typus1.JpnColNm = "外貨金額"                                       '20210304 Update
             typus1.SqlColNm = " B.GAI_KIN "
             typus1.SaveColNm = "GAI_KIN"
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlGeneral
@@ -770,7 +770,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "備考１"                                                  '20210304 Update No.1038
+        typus1.JpnColNm = "備考１"                                                  '20210304 Update
         typus1.SqlColNm = "B.BIKOU "
         typus1.SaveColNm = "BIKOU"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -778,7 +778,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "備考２"                                             '20210304 Update No.1038
+        typus1.JpnColNm = "備考２"                                             '20210304 Update
         typus1.SqlColNm = "B.BIKOU2 "
         typus1.SaveColNm = "BIKOU2"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -786,7 +786,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "マーク"                                                 '20210304 Update No.1063
+        typus1.JpnColNm = "マーク"                                                 '20210304 Update
         typus1.SqlColNm = "B.CHECK_MK "
         typus1.SaveColNm = "CHECK_MK"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -794,7 +794,7 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "受注No"                                              '20210304 Update No.1014
+        typus1.JpnColNm = "受注No"                                              '20210304 Update
         typus1.SqlColNm = "B.JYU_NO "
         typus1.SaveColNm = "JYU_NO"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
@@ -802,8 +802,8 @@ Partial Public Class PurchaseDetailForm
 
         typus1 = New FK12.gtypExpCol
         '入力値を保存
-        typus1.JpnColNm = "受注行No"                                              '20210304 Update No.1014
-        typus1.SqlColNm = "IsNull(JB.LINE_NO, '') AS JYU_LINE_NO"               '20210423 Update No.1863
+        typus1.JpnColNm = "受注行No"                                              '20210304 Update
+        typus1.SqlColNm = "IsNull(JB.LINE_NO, '') AS JYU_LINE_NO"               '20210423 Update
         typus1.SaveColNm = "JYU_LINE_NO"
         typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
         gusrFK12_ColEdit.Add(typus1)
@@ -891,7 +891,7 @@ Partial Public Class PurchaseDetailForm
         If FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New FK12.gtypExpCol
             '入力値を保存
-            typus1.JpnColNm = "国内・海外"                                                  '20210304 Update No.1009
+            typus1.JpnColNm = "国内・海外"                                                  '20210304 Update
             typus1.SqlColNm = "(CASE SK.GAIKOKU_FL WHEN 1 THEN '海外'" &
                                                   " ELSE '国内' END) AS GAIKOKU_FL_NM"
             typus1.SaveColNm = "GAIKOKU_FL_NM"
@@ -993,11 +993,11 @@ Partial Public Class PurchaseDetailForm
         ' expression needs the SO alias.
         If FK01.gunyUSE_SOUKO = FKDef.genmKyokaKbn.Ari Then
             typus1 = New FK12.gtypExpCol
-            typus1.JpnColNm = "倉庫区分名"                                               '20210304 Update No.1061
+            typus1.JpnColNm = "倉庫区分名"                                               '20210304 Update
             ' The alias SOUKO_KBN replaces the numeric code with its name, so the exported column
             ' holds text: 0 gives '直送', 1 '自社', 2 '預け'. Any other value, or NULL, gives an empty
             ' string.
-            typus1.SqlColNm = "CASE SO.SOUKO_KBN " &                                 '20210312 Update No.1108
+            typus1.SqlColNm = "CASE SO.SOUKO_KBN " &                                 '20210312 Update
                               "WHEN 0 " &
                               "THEN '直送' " &
                               "WHEN 1 " &
@@ -1006,7 +1006,7 @@ Partial Public Class PurchaseDetailForm
                               "THEN '預け' " &
                               "ELSE '' " &
                               "END AS SOUKO_KBN "
-            typus1.SaveColNm = "SOUKO_KBN"           '20210304 Update No.1062
+            typus1.SaveColNm = "SOUKO_KBN"           '20210304 Update
             typus1.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColEdit.Add(typus1)
         End If

@@ -123,10 +123,10 @@ Partial Public Class FRM_LS31_001
             End If
 
             '金額の符号は出力順に合わせる。貸借に関わらず、入金はプラス、出金はマイナス
-            '20200817 運用依頼No.134 再修正展開 Start *****
+            '20200817 再修正展開 Start *****
             If m_Joken.GenkinSir = True And m_Joken.KaikakeSir = False And m_Joken.MaeHaraiSir = False Then
             Else
-                '20200817 運用依頼No.134 再修正展開 End   *****
+                '20200817 再修正展開 End   *****
                 If PI_AllKei = True Or stKei.DataType = "3" Then
                     ' The payment column is filled only for the grand total or DataType "3". The
                     ' enclosing check skips it when cash purchases are selected without payables
@@ -161,14 +161,14 @@ Partial Public Class FRM_LS31_001
                         End If
                     End If
                 End If
-                '20200817 運用依頼No.134 再修正展開 Start *****
+                '20200817 再修正展開 Start *****
             End If
-            '20200817 運用依頼No.134 再修正展開 End   *****
+            '20200817 再修正展開 End   *****
 
-            '20200817 運用依頼No.134 再修正展開 Start *****
+            '20200817 再修正展開 Start *****
             If m_Joken.GenkinSir = True And m_Joken.KaikakeSir = False And m_Joken.MaeHaraiSir = False Then
             Else
-                '20200817 運用依頼No.134 再修正展開 End   *****
+                '20200817 再修正展開 End   *****
                 If m_Joken.chkSirsk_Out = False Then
                     ' All writes both balances: prepayment on the upper row and payables on the
                     ' lower row. Mae writes only the upper row, and any other
@@ -184,9 +184,9 @@ Partial Public Class FRM_LS31_001
 
                     End If
                 End If
-                '20200817 運用依頼No.134 再修正展開 Start *****
+                '20200817 再修正展開 Start *****
             End If
-            '20200817 運用依頼No.134 再修正展開 End   *****
+            '20200817 再修正展開 End   *****
 
             GSheet.Cells(intCntRow + 1, C_DSN_COLS_KESIARI).Value = stKei.DataNo '20150707 出力不具合修正 データＮｏをセット
 
@@ -225,10 +225,10 @@ Partial Public Class FRM_LS31_001
             ' The upper row's data number is cleared and the lower row's is set to 0 below.
             GSheet.Cells(intCntRow, C_DSN_COLS_KESIARI).Value = ""
 
-            '20200817 運用依頼No.134 再修正展開 Start *****
+            '20200817 再修正展開 Start *****
             If m_Joken.GenkinSir = True And m_Joken.KaikakeSir = False And m_Joken.MaeHaraiSir = False Then
             Else
-                '20200817 運用依頼No.134 再修正展開 End   *****
+                '20200817 再修正展開 End   *****
                 GSheet.Cells(intCntRow + 1, 2).Value = "　　　　　　　　　　　　　　【繰越】"
                 If m_Joken.Taisyo = Taisyo.All Then
                     GSheet.Cells(intCntRow, 11).Value = m_sirKei.MaeStartZan
@@ -238,9 +238,9 @@ Partial Public Class FRM_LS31_001
                 Else
                     GSheet.Cells(intCntRow + 1, 11).Value = m_sirKei.KaiStartZan
                 End If
-                '20200817 運用依頼No.134 再修正展開 Start *****
+                '20200817 再修正展開 Start *****
             End If
-            '20200817 運用依頼No.134 再修正展開 End   *****
+            '20200817 再修正展開 End   *****
 
             GSheet.Cells(intCntRow + 1, C_DSN_COLS_KESIARI).Value = 0
 

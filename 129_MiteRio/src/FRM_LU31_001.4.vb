@@ -127,13 +127,13 @@ Partial Public Class FRM_LU31_001
 
                 'BugFix 2017/07/20 シートのコピーエラー対応
                 l_vwtSheet = Nothing
-                '↓ 2019/02/25 Jトラ#80 add
+                '↓ 2019/02/25 add
                 l_vwtSheet = CType(FarPoint.Win.Serializer.LoadObjectXml(GetType(FarPoint.Win.Spread.SheetView), FarPoint.Win.Serializer.GetObjectXml(Me.spdMain.Sheets(0), "CopySheet"), "CopySheet"), FarPoint.Win.Spread.SheetView)
                 If l_vwtSheet Is Nothing Then
                     strErrMsg = "シートのコピーに失敗しました"
                     Exit Try
                 End If
-                '↑ 2019/02/25 Jトラ#80 add
+                '↑ 2019/02/25 add
                 '2019/11/27_multi id:2 add_s
                 l_vwtSheet.SheetName = SpdComm.CheckSameSheetNm(spdMain, m_tokKei.KeiNm)
                 l_vwtSheet.Visible = True

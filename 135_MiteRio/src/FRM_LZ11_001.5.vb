@@ -34,7 +34,7 @@ Partial Public Class FRM_LZ11_001
             ' When pages are split per warehouse, each sheet is one warehouse. The sheet name is
             ' matched against the trimmed SOUKO_RM to recover SOUKO_CD. If no name matches, the
             ' key stays empty and is sent as "Blank". If several match, the last one wins.
-            If m_Joken.KaiPage_Souko Then    '2022/11/14 (BugNo728)
+            If m_Joken.KaiPage_Souko Then    '2022/11/14
                 Dim nowSheetName As String
                 nowSheetName = spdMain.ActiveSheet.SheetName
                 For scnt As Integer = 0 To m_dsGroup.Tables(0).Rows.Count - 1

@@ -420,7 +420,7 @@ Partial Public Class ProductMasterForm
 
         Try
 
-            '2016.04.04 QA修正No435
+            '2016.04.04
             If btnF5.Enabled = True Then
                 ' Asked only while the save button is enabled, with No as the default. Declining
                 ' reopens the editor on the active cell and returns -255 without loading.
