@@ -274,7 +274,7 @@ Partial Public Class JournalEntryForm
                 e.Handled = True
                 ' Enter acts like Tab. It moves forward to the next tab stop, searches nested
                 ' containers, and wraps from the last control to the first.
-                SelectNextControl(CType(txtKariBmnCd, Control), True, True, True, True)
+                SelectNextControl(txtKariBmnCd, True, True, True, True)
 
         End Select
 
@@ -324,7 +324,7 @@ Partial Public Class JournalEntryForm
 
                 e.Handled = True
                 ' Enter moves to the next tab stop, wrapping at the end, as on the debit side.
-                SelectNextControl(CType(txtKasiBmnCd, Control), True, True, True, True)
+                SelectNextControl(txtKasiBmnCd, True, True, True, True)
 
         End Select
 
@@ -351,7 +351,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(DebitAccountCode, Control), True, True, True, True)
+                SelectNextControl(DebitAccountCode, True, True, True, True)
 
         End Select
 
@@ -370,7 +370,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(CreditAccountCode, Control), True, True, True, True)
+                SelectNextControl(CreditAccountCode, True, True, True, True)
 
         End Select
     End Sub
@@ -427,7 +427,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(DebitSubAccountCode, Control), True, True, True, True)
+                SelectNextControl(DebitSubAccountCode, True, True, True, True)
 
         End Select
 
@@ -485,7 +485,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(CreditSubAccountCode, Control), True, True, True, True)
+                SelectNextControl(CreditSubAccountCode, True, True, True, True)
 
         End Select
 
@@ -537,7 +537,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(txtKariBunKmkCd1, Control), True, True, True, True)
+                SelectNextControl(txtKariBunKmkCd1, True, True, True, True)
 
         End Select
 
@@ -556,7 +556,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(txtKariBunKmkCd2, Control), True, True, True, True)
+                SelectNextControl(txtKariBunKmkCd2, True, True, True, True)
 
         End Select
 
@@ -608,7 +608,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(CreditBreakdownCode1Text, Control), True, True, True, True)
+                SelectNextControl(CreditBreakdownCode1Text, True, True, True, True)
 
         End Select
 
@@ -627,7 +627,7 @@ Partial Public Class JournalEntryForm
             Case Keys.Enter
 
                 e.Handled = True
-                SelectNextControl(CType(CreditBreakdownCode2Text, Control), True, True, True, True)
+                SelectNextControl(CreditBreakdownCode2Text, True, True, True, True)
 
         End Select
 
