@@ -98,7 +98,7 @@ Partial Public Class FRM_M54_001
                         ' to gKetaTANKA_SYOSU_DISP decimals with the customer's rounding flag.
                         ' Example: 1234 at 10% gives 1357.4, so with zero decimals the result is
                         ' 1357 or 1358 depending on the flag.
-                        Dim decZeiKomiTnk As Decimal = CDec(FK01.FK01_RoundDecimal(decZeiNukiTnk * (100 + intZeiritsu) / 100, FK01.gKetaTANKA_SYOSU_DISP, MDL_M54_Main.m_clsTokTnk.m_tokKNG_HSU_FL))
+                        Dim decZeiKomiTnk As Decimal = FK01.FK01_RoundDecimal(decZeiNukiTnk * (100 + intZeiritsu) / 100, FK01.gKetaTANKA_SYOSU_DISP, MDL_M54_Main.m_clsTokTnk.m_tokKNG_HSU_FL)
 
                         SV.Cells(m_curRow, 14).Value = decZeiKomiTnk
                 End Select
@@ -191,7 +191,7 @@ Partial Public Class FRM_M54_001
                 ' Rates and prices start at 0, so later CDec reads and tax calculations get a
                 ' number, not an empty cell.
                 .Cells(intLastRow, 8, intLastRow, 14).Value = 0
-                .Cells(intLastRow, 16).Value = CInt(-1)
+                .Cells(intLastRow, 16).Value = -1
 
                 ' Exit Try skips intRtn = 0, so a lock failure returns -255.
                 If SetSpdCellLock(intLastRow, intLastRow, strErrMsg) < 0 Then Exit Try
