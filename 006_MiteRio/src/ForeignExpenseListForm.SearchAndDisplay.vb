@@ -410,7 +410,7 @@ ExitRtn:
             Call m_frmSyori.SetBarValue(dt.Rows.Count, 0, 0)
 
             '規格名列の見出しを設定
-            ResultSpread.Sheets(0).Columns(7).Label = gstrKIKAKU_TITLE
+            ResultSpread.Sheets(0).Columns(enmCol.Kikaku).Label = gstrKIKAKU_TITLE
 
             '該当帳票以外は表示しない
             For intI = 0 To ResultSpread.Sheets.Count - 1
@@ -453,7 +453,7 @@ ExitRtn:
 
             With ResultSpread.ActiveSheet
                 '先頭カラムは常に非表示
-                .Columns(0).Visible = False
+                .Columns(enmCol.DataNo).Visible = False
 
                 '行数設定
                 .RowCount = 0
@@ -463,25 +463,25 @@ ExitRtn:
 
                 ' Only sheet 0 received the heading above. This sets it on whichever sheet is now
                 ' shown.
-                .Columns(7).Label = gstrKIKAKU_TITLE
+                .Columns(enmCol.Kikaku).Label = gstrKIKAKU_TITLE
 
                 ' All columns get the text style first. The assignments below override it, so they
                 ' must come after this line.
                 .Columns(0, .Columns.Count - 1).StyleName = C_STYLENAME_TEXT
 
                 .Columns(colDenNo).StyleName = C_STYLENAME_TEXT_RIGHT
-                .Columns(8).StyleName = C_STYLENAME_TEXT_CENTER
+                .Columns(enmCol.LotNo).StyleName = C_STYLENAME_TEXT_CENTER
                 .Columns(C_DSN_COLS).StyleName = C_STYLENAME_TEXT_CENTER
 
-                .Columns(14).StyleName = C_STYLENAME_SUR
-                .Columns(15).StyleName = C_STYLENAME_JUR
-                .Columns(16).StyleName = C_STYLENAME_TANKA
+                .Columns(enmCol.Sur).StyleName = C_STYLENAME_SUR
+                .Columns(enmCol.Jur).StyleName = C_STYLENAME_JUR
+                .Columns(enmCol.HaifuTanka).StyleName = C_STYLENAME_TANKA
 
-                .Columns(9).StyleName = C_STYLENAME_CURRENCY
-                .Columns(10).StyleName = C_STYLENAME_CURRENCY
-                .Columns(11).StyleName = C_STYLENAME_CURRENCY
-                .Columns(12).StyleName = C_STYLENAME_CURRENCY
-                .Columns(13).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.Zeioff).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.Kanzei).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.Syokeihi).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.Sonota).StyleName = C_STYLENAME_CURRENCY
+                .Columns(enmCol.HaifuKin).StyleName = C_STYLENAME_CURRENCY
 
                 ' intJ advances once per table row, so grid row i always holds table row i.
                 intJ = 0
@@ -495,7 +495,7 @@ ExitRtn:
                     '通常行
                     If CInt(dr.Item("GOKEI_ROW")) <> 1 Then
                         '番号
-                        .Cells(intJ, 0).Text = dr.Item("DATA_NO")
+                        .Cells(intJ, enmCol.DataNo).Text = dr.Item("DATA_NO")
                         .Cells(intJ, colDenNo_02).Text = Com06_DayFmt(dr.Item("DEN_YMD"))
                         '仕入番号
                         .Cells(intJ, colDenNo).Text = dr.Item("DEN_NO")
@@ -505,37 +505,37 @@ ExitRtn:
                         .Cells(intJ, colSirNm).Text = CStr(dr.Item("SIRSK_RM")).Trim
 
                         '商品
-                        .Cells(intJ, 5).Text = CStr(dr.Item("HIN_CD")).Trim
-                        .Cells(intJ, 6).Text = CStr(dr.Item("HIN_NM1")).Trim
-                        .Cells(intJ, 7).Text = CStr(dr.Item("KIKAKU")).Trim
+                        .Cells(intJ, enmCol.HinCd).Text = CStr(dr.Item("HIN_CD")).Trim
+                        .Cells(intJ, enmCol.HinNm).Text = CStr(dr.Item("HIN_NM1")).Trim
+                        .Cells(intJ, enmCol.Kikaku).Text = CStr(dr.Item("KIKAKU")).Trim
 
                         'ロットNo
-                        .Cells(intJ, 8).Text = CStr(dr.Item("LOT_NO")).Trim
+                        .Cells(intJ, enmCol.LotNo).Text = CStr(dr.Item("LOT_NO")).Trim
 
-                        .Cells(intJ, 9).Value = CDec(dr.Item("ZEIOFF"))
+                        .Cells(intJ, enmCol.Zeioff).Value = CDec(dr.Item("ZEIOFF"))
 
                         '関税・諸経費
-                        .Cells(intJ, 10).Value = CDec(dr.Item("KANZEI"))
-                        .Cells(intJ, 11).Value = CDec(dr.Item("SYOKEIHI"))
+                        .Cells(intJ, enmCol.Kanzei).Value = CDec(dr.Item("KANZEI"))
+                        .Cells(intJ, enmCol.Syokeihi).Value = CDec(dr.Item("SYOKEIHI"))
 
-                        .Cells(intJ, 12).Value = CDec(dr.Item("SONOTA"))
+                        .Cells(intJ, enmCol.Sonota).Value = CDec(dr.Item("SONOTA"))
 
                         ' The allocated column shows HAIFU_KIN plus ZEIOFF, not HAIFU_KIN alone:
                         ' 1,200 and 300 display as 1,500. Total rows use the same sum.
-                        .Cells(intJ, 13).Value = CDec(dr.Item("HAIFU_KIN")) + CDec(dr.Item("ZEIOFF"))
+                        .Cells(intJ, enmCol.HaifuKin).Value = CDec(dr.Item("HAIFU_KIN")) + CDec(dr.Item("ZEIOFF"))
 
                         '数量
-                        .Cells(intJ, 14).Value = CDec(dr.Item("SUR"))
-                        .Cells(intJ, 15).Value = CDec(dr.Item("JUR"))
+                        .Cells(intJ, enmCol.Sur).Value = CDec(dr.Item("SUR"))
+                        .Cells(intJ, enmCol.Jur).Value = CDec(dr.Item("JUR"))
 
                         ' Flag "K" takes JUR_HAIFU_TANKA, any other value takes HAIFU_TANKA. The
                         ' flag itself is written to column 17 (C_DSN_COLS), so the grid shows
                         ' which unit cost was used.
                         If CStr(dr.Item("G_TANKA_FL")) = "K" Then
-                            .Cells(intJ, 16).Value = CDec(dr.Item("JUR_HAIFU_TANKA"))
+                            .Cells(intJ, enmCol.HaifuTanka).Value = CDec(dr.Item("JUR_HAIFU_TANKA"))
 
                         Else
-                            .Cells(intJ, 16).Value = CDec(dr.Item("HAIFU_TANKA"))
+                            .Cells(intJ, enmCol.HaifuTanka).Value = CDec(dr.Item("HAIFU_TANKA"))
                         End If
 
                         .Cells(intJ, C_DSN_COLS).Value = CStr(dr.Item("G_TANKA_FL"))
@@ -543,17 +543,17 @@ ExitRtn:
                         '----- ADD 2019/06/11 課題対応(43歳) ------------------------------------------>>>>>
                     Else
                         '商品
-                        .Cells(intJ, 6).Text = CStr(dr.Item("HIN_NM1")).Trim
+                        .Cells(intJ, enmCol.HinNm).Text = CStr(dr.Item("HIN_NM1")).Trim
 
-                        .Cells(intJ, 9).Value = CDec(dr.Item("ZEIOFF"))
+                        .Cells(intJ, enmCol.Zeioff).Value = CDec(dr.Item("ZEIOFF"))
 
                         '関税・諸経費
-                        .Cells(intJ, 10).Value = CDec(dr.Item("KANZEI"))
-                        .Cells(intJ, 11).Value = CDec(dr.Item("SYOKEIHI"))
+                        .Cells(intJ, enmCol.Kanzei).Value = CDec(dr.Item("KANZEI"))
+                        .Cells(intJ, enmCol.Syokeihi).Value = CDec(dr.Item("SYOKEIHI"))
 
-                        .Cells(intJ, 12).Value = CDec(dr.Item("SONOTA"))
+                        .Cells(intJ, enmCol.Sonota).Value = CDec(dr.Item("SONOTA"))
 
-                        .Cells(intJ, 13).Value = CDec(dr.Item("HAIFU_KIN")) + CDec(dr.Item("ZEIOFF"))
+                        .Cells(intJ, enmCol.HaifuKin).Value = CDec(dr.Item("HAIFU_KIN")) + CDec(dr.Item("ZEIOFF"))
                         '----- ADD 2019/06/11 課題対応(43歳) ------------------------------------------<<<<<
                     End If
 
@@ -722,7 +722,7 @@ ExitRtn:
 
             With ResultSpread.ActiveSheet
                 '選択された行の番号を取得
-                strNo = Trim(.Cells(e.Row, 0).Text)
+                strNo = Trim(.Cells(e.Row, enmCol.DataNo).Text)
 
                 '番号が取得できなければ終了
                 If strNo = "" Then
