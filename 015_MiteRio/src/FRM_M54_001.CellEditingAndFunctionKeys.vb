@@ -64,14 +64,14 @@ Partial Public Class FRM_M54_001
             ' color.
             If bolRowChanged Then
                 '行背景色設定
-                SV.Cells(m_curRow, 0 _
+                SV.Cells(m_curRow, enmCol.HenkoFlg _
                             ).Value = 1
                 SV.RowHeader.Rows(m_curRow).BackColor = FK01.gcolorChangeRow
 
                 Select Case m_curCol
                     ' Column 2 is the product code; SetHinInfo fills the row's product details
                     ' from the code in txtItiranMstCd.
-                    Case 2
+                    Case enmCol.HinCd
                         Call SetHinInfo(txtItiranMstCd.Text, m_curRow)
 
                         ' Entering a product code in the last row appends a blank row, so there is
@@ -80,9 +80,9 @@ Partial Public Class FRM_M54_001
                             Call SpdAddRow()
                         End If
 
-                    Case 11   ' 単価(税抜)
+                    Case enmCol.UriTnkNuki   ' 単価(税抜)
                         ' 単価から売上単価(税込)を計算する
-                        Dim decZeiNukiTnk As Decimal = CDec(SV.Cells(m_curRow, 11).Value)
+                        Dim decZeiNukiTnk As Decimal = CDec(SV.Cells(m_curRow, enmCol.UriTnkNuki).Value)
                         Dim intZeiritsu As Integer
 
                         ' Column 15 holds the tax category. The rate is looked up for today,
@@ -90,7 +90,7 @@ Partial Public Class FRM_M54_001
                         ' yyyyMMdd whatever the user's calendar. On a non-zero return column 14
                         ' keeps its old value, and Exit Sub still runs Finally, which shows
                         ' whatever is in strErrMsg.
-                        If MDL_M54_Main.m_clsKazei.GetZeirit(SV.Cells(m_curRow, 15).Text, Now.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo), intZeiritsu, strErrMsg) <> 0 Then
+                        If MDL_M54_Main.m_clsKazei.GetZeirit(SV.Cells(m_curRow, enmCol.KazeiUriCd).Text, Now.ToString("yyyyMMdd", DateTimeFormatInfo.InvariantInfo), intZeiritsu, strErrMsg) <> 0 Then
                             Exit Sub
                         End If
 
@@ -100,7 +100,7 @@ Partial Public Class FRM_M54_001
                         ' 1357 or 1358 depending on the flag.
                         Dim decZeiKomiTnk As Decimal = FK01.FK01_RoundDecimal(decZeiNukiTnk * (100 + intZeiritsu) / 100, FK01.gKetaTANKA_SYOSU_DISP, MDL_M54_Main.m_clsTokTnk.m_tokKNG_HSU_FL)
 
-                        SV.Cells(m_curRow, 14).Value = decZeiKomiTnk
+                        SV.Cells(m_curRow, enmCol.UriTnkKomi).Value = decZeiKomiTnk
                 End Select
 
             End If
@@ -131,12 +131,12 @@ Partial Public Class FRM_M54_001
             With spdMeisai.ActiveSheet
 
                 .RowHeader.Rows(PI_Row).BackColor = FK01.gcolorChangeRow
-                .Cells(PI_Row, 0).Value = CStr(1)
+                .Cells(PI_Row, enmCol.HenkoFlg).Value = CStr(1)
 
                 ' Column 1 is the delete checkbox. A checked row has every cell from column 2 on
                 ' locked, skipped by navigation and grayed; unchecked rows get the normal lock
                 ' again via SetSpdCellLock.
-                If CBool(.Cells(PI_Row, 1).Value) = True Then
+                If CBool(.Cells(PI_Row, enmCol.DelBtn).Value) = True Then
                     Call SpdComm.SetCellState(spdMeisai.ActiveSheet, PI_Row, 2, PI_Row, .ColumnCount - 1, SpdComm.genmCellState.UnEditable_Skip)
                     .Cells(PI_Row, 2, PI_Row, .ColumnCount - 1).BackColor = SpdComm.spdDeathRowBackColor
                 Else
@@ -174,7 +174,7 @@ Partial Public Class FRM_M54_001
 
                 .AddRows(.RowCount, 1)
                 Dim intLastRow As Integer = .RowCount - 1
-                .Cells(intLastRow, 1).StyleName = C_STYLENAME_DELCHK
+                .Cells(intLastRow, enmCol.DelBtn).StyleName = C_STYLENAME_DELCHK
                 .Cells(intLastRow, 2, intLastRow, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT
                 .Cells(intLastRow, 8, intLastRow, 8).StyleName = C_STYLENAME_RATE
                 .Cells(intLastRow, 9, intLastRow, 14).StyleName = C_STYLENAME_TANKA
@@ -186,12 +186,12 @@ Partial Public Class FRM_M54_001
                 End If
                 ' LineBorder flags are left, top, right, bottom: a left edge on column 12 and a
                 ' right edge on column 14 frame the tax-inclusive columns 12–14.
-                .Cells(intLastRow, 12).Border = New LineBorder(Color.Black, 1, True, False, False, False)
-                .Cells(intLastRow, 14).Border = New LineBorder(Color.Black, 1, False, False, True, False)
+                .Cells(intLastRow, enmCol.HuriTnkKomi).Border = New LineBorder(Color.Black, 1, True, False, False, False)
+                .Cells(intLastRow, enmCol.UriTnkKomi).Border = New LineBorder(Color.Black, 1, False, False, True, False)
                 ' Rates and prices start at 0, so later CDec reads and tax calculations get a
                 ' number, not an empty cell.
                 .Cells(intLastRow, 8, intLastRow, 14).Value = 0
-                .Cells(intLastRow, 16).Value = -1
+                .Cells(intLastRow, enmCol.Cnter).Value = -1
 
                 ' Exit Try skips intRtn = 0, so a lock failure returns -255.
                 If SetSpdCellLock(intLastRow, intLastRow, strErrMsg) < 0 Then Exit Try
@@ -223,50 +223,50 @@ Partial Public Class FRM_M54_001
         ' Column layout: 8 rate, 9–11 standard, adopted and customer price excluding tax, 12–14
         ' the same three including tax.
         Select Case PI_Col
-            Case 1
+            Case enmCol.DelBtn
                 lblSetumei.Text = "【削除】この行を削除する場合はチェックをつけてください"
-            Case 2
+            Case enmCol.HinCd
                 lblSetumei.Text = "【商品ｺｰﾄﾞ】得意先別単価を設定する商品コードを指定してください"
-            Case 3
+            Case enmCol.HinRm
                 lblSetumei.Text = "【商品略名】商品の略名です"
-            Case 4
+            Case enmCol.HinNm2
                 lblSetumei.Text = "【" & FK01.gstrKIKAKU_TITLE & "】商品の" & FK01.gstrKIKAKU_TITLE & "です"
-            Case 5
+            Case enmCol.HinBnrNm
                 lblSetumei.Text = "【分類名】商品の分類名です"
-            Case 6
+            Case enmCol.TaniNm
                 lblSetumei.Text = "【単位】商品の単位です"
-            Case 7
+            Case enmCol.KazeiUriRm
                 lblSetumei.Text = "【課税区分】商品の課税区分です"
-            Case 8
+            Case enmCol.KakeRate
                 lblSetumei.Text = "【掛率（％）】得意先別商品掛率です。掛率が入力されている場合、得意先別商品単価よりも優先されます。"
 
-            Case 9
+            Case enmCol.HuriTnkNuki
                 If m_useKakeRate Then
                     lblSetumei.Text = "【標準売上単価(税抜)】商品の標準売上単価(税抜)に得意先の掛率を掛けた金額です"
                 Else
                     lblSetumei.Text = "【標準売上単価(税抜)】商品の標準売上単価(税抜)です"
                 End If
-            Case 12
+            Case enmCol.HuriTnkKomi
                 If m_useKakeRate Then
                     lblSetumei.Text = "【標準売上単価(税込)】商品の標準売上単価(税込)に得意先の掛率を掛けた金額です"
                 Else
                     lblSetumei.Text = "【標準売上単価(税込)】商品の標準売上単価(税込)です"
                 End If
-            Case 10
+            Case enmCol.HanbTnkNuki
                 If m_useKakeRate Then
                     lblSetumei.Text = "【" & Me.lblTkaSyurui.Text & "(税抜)】この得意先が採用している単価(税抜)に得意先の掛率を掛けた金額です"
                 Else
                     lblSetumei.Text = "【" & Me.lblTkaSyurui.Text & "(税抜)】この得意先が採用している単価(税抜)です"
                 End If
-            Case 13
+            Case enmCol.HanbTnkKomi
                 If m_useKakeRate Then
                     lblSetumei.Text = "【" & Me.lblTkaSyurui.Text & "(税込)】この得意先が採用している単価(税込)に得意先の掛率を掛けた金額です"
                 Else
                     lblSetumei.Text = "【" & Me.lblTkaSyurui.Text & "(税込)】この得意先が採用している単価(税込)です"
                 End If
-            Case 11
+            Case enmCol.UriTnkNuki
                 lblSetumei.Text = "【単価(税抜)】この得意先の税抜き商品単価です"
-            Case 14
+            Case enmCol.UriTnkKomi
                 lblSetumei.Text = "【単価(税込)】この得意先の税込み商品単価です"
 
             Case Else
@@ -631,10 +631,10 @@ Partial Public Class FRM_M54_001
         With spdMeisai.ActiveSheet
 
             Select Case m_curCol
-                Case 2
+                Case enmCol.HinCd
                     ' A code picked in the lookup also fills column 3, the short name, from m_Rm;
                     ' only the product code column reacts.
-                    .Cells(m_curRow, 3).Text = txtItiranMstCd.m_Rm
+                    .Cells(m_curRow, enmCol.HinRm).Text = txtItiranMstCd.m_Rm
                     Call SetHinInfo(txtItiranMstCd.Text, m_curRow)
                 Case Else
             End Select

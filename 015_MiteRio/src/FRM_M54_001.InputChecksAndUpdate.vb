@@ -143,13 +143,13 @@ Partial Public Class FRM_M54_001
                 For i = 0 To sprTmp.RowCount - 2
 
                     ' Rows checked for deletion are not validated.
-                    If Not CBool(sprTmp.Cells(i, 1).Value) Then
+                    If Not CBool(sprTmp.Cells(i, enmCol.DelBtn).Value) Then
                         ' Column 16 holds the counter read with the row; -1 marks a row added on
                         ' screen.
-                        If CInt(sprTmp.Cells(i, 16).Value) = -1 Then   'カウンターが-1だったら新規行
+                        If CInt(sprTmp.Cells(i, enmCol.Cnter).Value) = -1 Then   'カウンターが-1だったら新規行
 
                             '空欄の場合
-                            If sprTmp.Cells(i, 2).Text = "" Then
+                            If sprTmp.Cells(i, enmCol.HinCd).Text = "" Then
                                 strErrMsg = "商品ｺｰﾄﾞを入力して下さい。"
                                 intErrRow = i
                                 intErrCol = 2
@@ -160,7 +160,7 @@ Partial Public Class FRM_M54_001
                             For ii As Integer = 0 To i - 1
                                 ' This compares against every row above, whether new, existing or
                                 ' checked for deletion.
-                                If sprTmp.Cells(ii, 2).Text = sprTmp.Cells(i, 2).Text Then
+                                If sprTmp.Cells(ii, enmCol.HinCd).Text = sprTmp.Cells(i, enmCol.HinCd).Text Then
                                     strErrMsg = "商品ｺｰﾄﾞが重複しています"
                                     intErrRow = i
                                     intErrCol = 2
@@ -240,15 +240,15 @@ Partial Public Class FRM_M54_001
 
                 ' Only rows whose column 0 is 1 are saved. Editing and the bulk rate setting set
                 ' that flag.
-                If CInt(sprTmp.Cells(reg, 0).Value) = 1 Then
-                    If sprTmp.Cells(reg, 16).Text = "-1" Then
+                If CInt(sprTmp.Cells(reg, enmCol.HenkoFlg).Value) = 1 Then
+                    If sprTmp.Cells(reg, enmCol.Cnter).Text = "-1" Then
                         ' A new row that is also checked for deletion gets no instruction and is
                         ' skipped, since it has nothing in the database.
-                        If Not CBool(sprTmp.Cells(reg, 1).Value) Then
+                        If Not CBool(sprTmp.Cells(reg, enmCol.DelBtn).Value) Then
                             typTokTnk.KousinSiji = MstDef.defKousin.Add
                         End If
                     Else
-                        If CBool(sprTmp.Cells(reg, 1).Value) Then
+                        If CBool(sprTmp.Cells(reg, enmCol.DelBtn).Value) Then
                             typTokTnk.KousinSiji = MstDef.defKousin.Del
                         Else
                             typTokTnk.KousinSiji = MstDef.defKousin.Upd
@@ -259,17 +259,17 @@ Partial Public Class FRM_M54_001
                 'ここまでで「追加・更新・削除」のいずれかに設定されている
                 If typTokTnk.KousinSiji <> MstDef.defKousin.Skip Then
                     typTokTnk.TOKSK_CD = m_tokskCd
-                    typTokTnk.HIN_CD = sprTmp.Cells(reg, 2).Text
+                    typTokTnk.HIN_CD = sprTmp.Cells(reg, enmCol.HinCd).Text
                     typTokTnk.TANKA_FL = m_tankaFl
                     ' A deletion carries only the key fields: customer, product and basis.
                     If typTokTnk.KousinSiji = MstDef.defKousin.Add Or typTokTnk.KousinSiji = MstDef.defKousin.Upd Then
-                        typTokTnk.KAKE_RATE = CInt(sprTmp.Cells(reg, 8).Value)
-                        typTokTnk.URI_TNK_NUKI = CDec(sprTmp.Cells(reg, 11).Value)
-                        typTokTnk.URI_TNK_KOMI = CDec(sprTmp.Cells(reg, 14).Value)
+                        typTokTnk.KAKE_RATE = CInt(sprTmp.Cells(reg, enmCol.KakeRate).Value)
+                        typTokTnk.URI_TNK_NUKI = CDec(sprTmp.Cells(reg, enmCol.UriTnkNuki).Value)
+                        typTokTnk.URI_TNK_KOMI = CDec(sprTmp.Cells(reg, enmCol.UriTnkKomi).Value)
                         ' The counter read at listing time is passed on. It is used for optimistic
                         ' exclusion, so the update can detect a row that changed since it was
                         ' read. New rows carry -1.
-                        typTokTnk.CNTER = CInt(sprTmp.Cells(reg, 16).Value)
+                        typTokTnk.CNTER = CInt(sprTmp.Cells(reg, enmCol.Cnter).Value)
                     End If
                     lstTokTnk.Add(typTokTnk)
                 End If
@@ -470,12 +470,12 @@ Partial Public Class FRM_M54_001
                 For i As Integer = 0 To .RowCount - 1
 
                     '未入力の行は設定しない
-                    If .Cells(i, 2).Text <> "" Then
-                        .Cells(i, 8).Value = txtTokskRate.Value
+                    If .Cells(i, enmCol.HinCd).Text <> "" Then
+                        .Cells(i, enmCol.KakeRate).Value = txtTokskRate.Value
                         ' Marking the row as changed is what makes the save include it. Rows
                         ' already checked for deletion are marked too, and they are still saved as
                         ' deletions.
-                        .Cells(i, 0).Value = 1
+                        .Cells(i, enmCol.HenkoFlg).Value = 1
                         .RowHeader.Rows(i).BackColor = gcolorChangeRow
                     End If
 
@@ -672,8 +672,8 @@ Partial Public Class FRM_M54_001
             ' Setting the count to 0 first drops the previous rows with their values and styles
             ' before the sheet is sized for the new data.
             spdMeisai.ActiveSheet.RowCount = m_tokskTnk.Count
-            spdMeisai.ActiveSheet.Columns(13).Label = lblTkaSyurui.Text & "(円)"
-            spdMeisai.ActiveSheet.Columns(10).Label = lblTkaSyurui.Text & "(円)"
+            spdMeisai.ActiveSheet.Columns(enmCol.HanbTnkKomi).Label = lblTkaSyurui.Text & "(円)"
+            spdMeisai.ActiveSheet.Columns(enmCol.HanbTnkNuki).Label = lblTkaSyurui.Text & "(円)"
 
             'セルスタイル設定
             If spdMeisai.ActiveSheet.RowCount <> 0 Then
@@ -700,22 +700,22 @@ Partial Public Class FRM_M54_001
                 '1行ずつ制御する
                 '内部変数に格納したデータをスプレッドに反映する 
                 For intLoop1 = 0 To m_tokskTnk.Count - 1
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 2).Text = Trim(m_tokskTnk(intLoop1).HIN_CD)      '商品コード
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 3).Text = Trim(m_tokskTnk(intLoop1).HIN_RM)      '商品略名
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 4).Text = Trim(m_tokskTnk(intLoop1).HIN_NM2)      '商品名
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 5).Text = Trim(m_tokskTnk(intLoop1).HIN_BNR_NM1)     '分類名称
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 6).Text = Trim(m_tokskTnk(intLoop1).TANI_NM)    'TANI_NMに単位CDが入ってくる
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 7).Text = Trim(m_tokskTnk(intLoop1).KAZEI_URIRM)    '消費税区分
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 8).Value = m_tokskTnk(intLoop1).KAKE_RATE
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 9).Value = m_tokskTnk(intLoop1).HURI_TNK_NUKI
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 10).Value = m_tokskTnk(intLoop1).HANB_TNK_NUKI
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 11).Value = m_tokskTnk(intLoop1).URI_TNK_NUKI
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 12).Value = m_tokskTnk(intLoop1).HURI_TNK_KOMI
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 13).Value = m_tokskTnk(intLoop1).HANB_TNK_KOMI
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 14).Value = m_tokskTnk(intLoop1).URI_TNK_KOMI
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 15).Text = Trim(m_tokskTnk(intLoop1).KAZEI_URICD) '消費税区分コード
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HinCd).Text = Trim(m_tokskTnk(intLoop1).HIN_CD)      '商品コード
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HinRm).Text = Trim(m_tokskTnk(intLoop1).HIN_RM)      '商品略名
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HinNm2).Text = Trim(m_tokskTnk(intLoop1).HIN_NM2)      '商品名
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HinBnrNm).Text = Trim(m_tokskTnk(intLoop1).HIN_BNR_NM1)     '分類名称
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.TaniNm).Text = Trim(m_tokskTnk(intLoop1).TANI_NM)    'TANI_NMに単位CDが入ってくる
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.KazeiUriRm).Text = Trim(m_tokskTnk(intLoop1).KAZEI_URIRM)    '消費税区分
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.KakeRate).Value = m_tokskTnk(intLoop1).KAKE_RATE
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HuriTnkNuki).Value = m_tokskTnk(intLoop1).HURI_TNK_NUKI
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HanbTnkNuki).Value = m_tokskTnk(intLoop1).HANB_TNK_NUKI
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.UriTnkNuki).Value = m_tokskTnk(intLoop1).URI_TNK_NUKI
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HuriTnkKomi).Value = m_tokskTnk(intLoop1).HURI_TNK_KOMI
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.HanbTnkKomi).Value = m_tokskTnk(intLoop1).HANB_TNK_KOMI
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.UriTnkKomi).Value = m_tokskTnk(intLoop1).URI_TNK_KOMI
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.KazeiUriCd).Text = Trim(m_tokskTnk(intLoop1).KAZEI_URICD) '消費税区分コード
                     ' The save reads this back. -1 would turn the row into an addition.
-                    spdMeisai.ActiveSheet.Cells(intLoop1, 16).Value = m_tokskTnk(intLoop1).CNTER           '楽観的排他用に格納
+                    spdMeisai.ActiveSheet.Cells(intLoop1, enmCol.Cnter).Value = m_tokskTnk(intLoop1).CNTER           '楽観的排他用に格納
 
 
                 Next

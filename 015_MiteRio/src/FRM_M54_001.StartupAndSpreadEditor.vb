@@ -220,11 +220,11 @@ Partial Public Class FRM_M54_001
                 .ColumnCount = 17
                 .RowCount = 0
                 ''隠し項目
-                .Columns(0).Visible = False
-                .Columns(6).Visible = False
-                .Columns(15).Visible = False
+                .Columns(enmCol.HenkoFlg).Visible = False
+                .Columns(enmCol.TaniNm).Visible = False
+                .Columns(enmCol.KazeiUriCd).Visible = False
 
-                .Columns(16).Visible = False
+                .Columns(enmCol.Cnter).Visible = False
 
             End With
 
@@ -280,7 +280,7 @@ Partial Public Class FRM_M54_001
                     SetCellState(.ActiveSheet, PI_FirstRow, 2,
                                 PI_LastRow, 2, genmCellState.UnEditable_Skip)
                     ''個別の商品が登録されている場合、商品コードは変更不可
-                ElseIf .ActiveSheet.Cells(PI_FirstRow, 16).Text <> "-1" Then
+                ElseIf .ActiveSheet.Cells(PI_FirstRow, enmCol.Cnter).Text <> "-1" Then
                     SetCellState(.ActiveSheet, PI_FirstRow, 2,
                                 PI_LastRow, 2, genmCellState.UnEditable_Skip)
 
@@ -636,13 +636,13 @@ Partial Public Class FRM_M54_001
         ' Only columns 2, 8, 11 and 14 have an editor. Every other column leaves m_curEditor as
         ' Nothing.
         Select Case m_curCol
-            Case 2
+            Case enmCol.HinCd
                 m_curEditor = txtItiranMstCd
 
             ' Columns 11 and 14 share txtItiranNum, so its range and format are set again every
             ' time it is chosen. Both allow 9 integer digits and 0–999999999. Only the decimal
             ' places differ.
-            Case 11
+            Case enmCol.UriTnkNuki
                 m_curEditor = txtItiranNum
                 ''数値エディタの属性を切り替える
                 If MDL_M54_Main.m_clsToksk.myData.TUKA_CD = "JPY" Then
@@ -663,7 +663,7 @@ Partial Public Class FRM_M54_001
                     m_curEditor = txtItiranNum
                 End If
 
-            Case 14
+            Case enmCol.UriTnkKomi
                 With txtItiranNum
                     .orgMaxValue = 999999999
                     .orgMinValue = 0
@@ -671,7 +671,7 @@ Partial Public Class FRM_M54_001
                     Call .SetInputFields(9, gKetaTANKA_SYOSU_DISP, "")
                 End With
                 m_curEditor = txtItiranNum
-            Case 8
+            Case enmCol.KakeRate
                 m_curEditor = txtItiranRate
             Case Else
                 m_curEditor = Nothing
