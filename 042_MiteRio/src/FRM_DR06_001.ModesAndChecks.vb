@@ -71,7 +71,7 @@ Partial Public Class FRM_DR06_001
                 .Text = ""
                 ' Clearing the text by code would otherwise count as an edit, so the modified flag
                 ' is reset.
-                CType(Me.txtJyuNo, EditBase).Modified = False
+                Me.txtJyuNo.Modified = False
             End With
             ' Resetting this keeps a later read from using the previous order's data number.
             m_nDataNo = 0
