@@ -567,7 +567,7 @@ proc_exit:
                 If TypeOf pnl Is Panel Then
                     ' CStr of a Nothing Tag gives an empty string, so untagged panels keep their
                     ' current visibility.
-                    If CStr(CType(pnl, Panel).Tag) = "海外" Then
+                    If CStr(pnl.Tag) = "海外" Then
                         pnl.Visible = isForeign
                     End If
                 End If
