@@ -313,14 +313,14 @@ Partial Public Class FRM_LU54_001
                 ' The code is cleared before CdCheck runs, so a code entered under the other base
                 ' type is not kept.
                 Me.txtTokskCd.Text = ""
-                CType(txtTokskCd, Ctl_GcCdBox).CdCheck()
+                txtTokskCd.CdCheck()
                 Me.txtSirskCd.ReadOnly = False
                 Me.txtSirskCd.TabStop = True
             Case Me.radJyu.Checked, Me.radUri.Checked
                 Me.txtSirskCd.ReadOnly = True
                 Me.txtSirskCd.TabStop = False
                 Me.txtSirskCd.Text = ""
-                CType(txtSirskCd, Ctl_GcCdBox).CdCheck()
+                txtSirskCd.CdCheck()
                 Me.txtTokskCd.ReadOnly = False
                 Me.txtTokskCd.TabStop = True
         End Select
@@ -342,7 +342,7 @@ Partial Public Class FRM_LU54_001
         For i = 0 To PI_Container.Length - 1
             ' Only the direct children of each passed control are scanned. Recursion goes into
             ' Panel and GroupBox only, so controls in other containers are never reached.
-            For Each ctl As System.Windows.Forms.Control In CType(PI_Container(i), System.Windows.Forms.Control).Controls
+            For Each ctl As System.Windows.Forms.Control In PI_Container(i).Controls
                 Select Case True
                     Case TypeOf ctl Is Ctl_GcColorText  'TextControl
                         With CType(ctl, Ctl_GcColorText)

@@ -574,13 +574,13 @@ Partial Public Class FRM_LU54_001
     ''' <remarks></remarks>
     Private Sub txtJyuNoFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenNoFr.Validated
         txtDenNoFr.Text = Trim(txtDenNoFr.Text)
-        If CBool(radJyu.Checked) Or CBool(radHtu.Checked) Then
+        If radJyu.Checked Or radHtu.Checked Then
             ' Pads the number to 9 characters with leading spaces so the text comparison below
             ' follows numeric order: "123" sorts after "1000", but "      123" sorts before "
             ' 1000". Sales and purchase numbers are not padded, so for them the comparison is
             ' plain text.
             txtDenNoFr.Text = String.Format("{0, " & CStr(9) & "}", txtDenNoFr.Text)
-        ElseIf CBool(radHtu.Checked) Then
+        ElseIf radHtu.Checked Then
             txtDenNoFr.Text = String.Format("{0, " & CStr(9) & "}", txtDenNoFr.Text)
         End If
 
@@ -603,11 +603,11 @@ Partial Public Class FRM_LU54_001
     Private Sub txtJyuNoTo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenNoTo.Validated
         txtDenNoTo.Text = Trim(txtDenNoTo.Text)
 
-        If CBool(radJyu.Checked) Or CBool(radHtu.Checked) Then
+        If radJyu.Checked Or radHtu.Checked Then
             ' Uses the same 9-character right alignment as the From box, so both ends compare the
             ' same way.
             txtDenNoTo.Text = String.Format("{0, " & CStr(9) & "}", txtDenNoTo.Text)
-        ElseIf CBool(radHtu.Checked) Then
+        ElseIf radHtu.Checked Then
             txtDenNoTo.Text = String.Format("{0, " & CStr(9) & "}", txtDenNoTo.Text)
         End If
     End Sub

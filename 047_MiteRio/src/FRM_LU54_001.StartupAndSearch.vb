@@ -187,10 +187,10 @@ Partial Public Class FRM_LU54_001
         Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "WindowState", CInt(Me.WindowState))
         ' While maximized these are the maximized bounds; the constructor does not read them when
         ' the saved state is Maximized.
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", CInt(Me.Width))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", CInt(Me.Height))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", CInt(Me.Top))
-        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", CInt(Me.Left))
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenWidth", Me.Width)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenHeight", Me.Height)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenTop", Me.Top)
+        Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "GamenLeft", Me.Left)
 
         WriteIni()
 
