@@ -390,7 +390,7 @@ Partial Public Class FRM_LU54_001
             '　デフォルトResetをして、Formの値に応じて印字条件を作成する。
             m_prtJoken.Length = 0
 
-            'NO.2999 出力形式が「一覧印字」の場合を追記
+            '出力形式が「一覧印字」の場合を追記
             Select Case MDL_LU54_Main.m_Joken.Tyohyo
                 Case MDL_LU54_001.TaisyoSyu.Jyu
                     m_prtJoken.AppendLine("受注No: " & MDL_LU54_Main.m_Joken.DenNoFr & "～" & MDL_LU54_Main.m_Joken.DenNoTo & " ")
