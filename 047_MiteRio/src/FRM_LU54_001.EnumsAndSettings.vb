@@ -216,7 +216,7 @@ Partial Public Class FRM_LU54_001
     ''' button being unchecked, and each run resets the related-type check boxes, so any related
     ''' types the user ticked are overwritten whenever the base type changes.
     ''' </summary>
-    Private Sub radJyuNoGokei_CheckedChanged(sender As Object, e As EventArgs) Handles radSir.CheckedChanged, radHtu.CheckedChanged, radUri.CheckedChanged, radJyu.CheckedChanged
+    Private Sub radTaisyo_CheckedChanged(sender As Object, e As EventArgs) Handles radSir.CheckedChanged, radHtu.CheckedChanged, radUri.CheckedChanged, radJyu.CheckedChanged
 
         If radJyu.Checked Then
             'ラジオボタン受注の場合

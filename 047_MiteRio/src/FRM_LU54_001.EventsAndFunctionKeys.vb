@@ -445,7 +445,7 @@ Partial Public Class FRM_LU54_001
     '******************************************************************************
     '部品イベント(Sub)
     '******************************************************************************
-    Private Sub txtNoukiYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenYmdFr.Validated
+    Private Sub txtDenYmdFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenYmdFr.Validated
         With txtDenYmdFr
             With txtDenYmdTo
                 ' Compares the trimmed text. When To sorts before From, To is set to From.
@@ -463,7 +463,7 @@ Partial Public Class FRM_LU54_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtJyuNo_DropDownOpening(ByVal sender As Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtDenNoFr.DropDownOpening, txtDenNoTo.DropDownOpening
+    Private Sub txtDenNo_DropDownOpening(ByVal sender As Object, ByVal e As GrapeCity.Win.Editors.DropDownOpeningEventArgs) Handles txtDenNoFr.DropDownOpening, txtDenNoTo.DropDownOpening
         '部品標準の参照を表示しないようにするため、ここでキャンセル処理を行う
         e.Cancel = True
         ' KeyDownイベントを呼び出す
@@ -572,7 +572,7 @@ Partial Public Class FRM_LU54_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtJyuNoFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenNoFr.Validated
+    Private Sub txtDenNoFr_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenNoFr.Validated
         txtDenNoFr.Text = Trim(txtDenNoFr.Text)
         If radJyu.Checked Or radHtu.Checked Then
             ' Pads the number to 9 characters with leading spaces so the text comparison below
@@ -600,7 +600,7 @@ Partial Public Class FRM_LU54_001
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtJyuNoTo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenNoTo.Validated
+    Private Sub txtDenNoTo_Validated(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDenNoTo.Validated
         txtDenNoTo.Text = Trim(txtDenNoTo.Text)
 
         If radJyu.Checked Or radHtu.Checked Then
