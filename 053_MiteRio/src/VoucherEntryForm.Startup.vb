@@ -11,7 +11,7 @@ Partial Public Class VoucherEntryForm
 #Region "Const"
 #End Region
 
-    Private Sub FRM_C81_001_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+    Private Sub FRM_C81_002_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
         ' While the form is disabled it shows the wait cursor and the progress animation.
         ' Re-enabling the form restores both.
         If Enabled Then
