@@ -154,7 +154,7 @@ Partial Public Class FRM_C03_001
                 ' is chosen.
                 If cboDenBnr.SelectedItem.Tag.ToString = "B" Then
                     For i = 1 To cboSaibanhou.Items.Count - 1
-                        If CInt(cboSaibanhou.Items(i).Tag) <> 4 Then cboSaibanhou.Items(i).Visible = False '永久は使用不可
+                        If CInt(cboSaibanhou.Items(i).Tag) <> FKDef.genmSaibanHou.EikyuRenban Then cboSaibanhou.Items(i).Visible = False '永久は使用不可
                     Next
                 Else
                     For i = 1 To cboSaibanhou.Items.Count - 1
