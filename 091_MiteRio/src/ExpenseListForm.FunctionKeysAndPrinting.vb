@@ -28,7 +28,7 @@ Partial Public Class ExpenseListForm
 
     '帳票出力用メンバー変数 
 
-    ''2021.10 Mantis1430 ADD Sta
+    ''2021.10 ADD Sta
     Private Function ReadPgHandle(ByVal PI_PgId As String, ByRef PO_ErrMsg As String) As Integer
 
         Dim ds As DataSet = Nothing
@@ -90,7 +90,7 @@ EXIT_PROC:
         End Try
         Return _ret
     End Function
-    ''2021.10 Mantis1430 ADD End
+    ''2021.10 ADD End
     Protected Overrides Sub SubF5Syori()
     End Sub
 
@@ -163,9 +163,9 @@ EXIT_PROC:
             Dim objFrame As System.Diagnostics.StackFrame = New StackTrace().GetFrame(0)
             strErrMsg = ex.Message & vbCrLf & vbCrLf & objFrame.GetMethod.ReflectedType.ToString() & vbCrLf & objFrame.GetMethod.Name
         Finally
-            '2021.09 mantis1430 追加 s
+            '2021.09 追加 s
             FK01_SetDefaultPrinter(FK01.gstrDefaultPrinterNm)
-            '2021.09 mantis1430 追加 e
+            '2021.09 追加 e
             Try
                 Dim retHWND As IntPtr
                 Dim retErrMsg As String = ""
