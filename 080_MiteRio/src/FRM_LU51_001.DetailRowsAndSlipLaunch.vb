@@ -196,17 +196,17 @@ Partial Public Class FRM_LU51_001
 
             If PI_All = True Then
                 ' Column 3 marks the row type: 1 for an order subtotal, 2 for the grand total.
-                vSpsMain.Cells(nRowCount, 3).Value = CInt(2)   '集計行
+                vSpsMain.Cells(nRowCount, 3).Value = 2   '集計行
                 vSpsMain.Cells(nRowCount, 4).Value = "総合計"   '行名
             Else
-                vSpsMain.Cells(nRowCount, 3).Value = CInt(1)   '集計行
+                vSpsMain.Cells(nRowCount, 3).Value = 1   '集計行
             End If
 
             '粗利額計算
             If vMyKei.JyuKin <> 0 Then
                 vSpsMain.Cells(nRowCount, 5).Text = "粗利　" _
                 & String.Format("{0:#,##0}", vMyKei.JyuKin - vMyKei.SirKin) _
-                & "  率 " & CStr(COM07_RoundDecimal(CDec((((vMyKei.JyuKin - vMyKei.SirKin) / vMyKei.JyuKin) * 100)), 1, Com07_RoundKbn.Down, False)) & "%"
+                & "  率 " & CStr(COM07_RoundDecimal((((vMyKei.JyuKin - vMyKei.SirKin) / vMyKei.JyuKin) * 100), 1, Com07_RoundKbn.Down, False)) & "%"
             Else
                 vSpsMain.Cells(nRowCount, 5).Text = "粗利　" _
                       & String.Format("{0:#,##0}", vMyKei.JyuKin - vMyKei.SirKin)
