@@ -568,7 +568,7 @@ Partial Public Class FRM_LU51_001
                 Select Case vRet
                     Case RTN_OK
                         Exit Do
-                    Case 15
+                    Case Com01Def.Com01Err.Inv
                         '見つからない場合　５秒権待つ
                         nChkCount += 1
                         If nChkCount > 50 Then
@@ -641,7 +641,7 @@ Partial Public Class FRM_LU51_001
                 Exit Function
             ElseIf RtnDB = Com01Def.Com01Err.Inv Then
                 '読み込み不可
-                Return 15
+                Return Com01Def.Com01Err.Inv
             End If
 
             ' RTN_OK tells the caller the program has registered itself.
