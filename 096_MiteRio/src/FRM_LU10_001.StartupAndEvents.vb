@@ -422,8 +422,8 @@ Partial Public Class FRM_LU10_001
                         If .Visible Then
                             ' Visible columns cannot shrink below 5, so a column cannot be dragged
                             ' to nothing and lost. Hidden columns are left alone.
-                            If .Width < 5 Then
-                                .Width = 5
+                            If .Width < C_DISPCOL_WIDTH_MIN Then
+                                .Width = C_DISPCOL_WIDTH_MIN
                             End If
                         End If
                     End With
@@ -524,7 +524,7 @@ Partial Public Class FRM_LU10_001
                         ' saved width. Saved widths under 5 are ignored, matching the minimum
                         ' enforced in spd1_ColumnWidthChanged.
                         Dim nRtn As Integer = Com05_IniGet(gstrMyPgIniFullPath, Me.Name, "ColWidth_" & CType(i, colIdx).ToString, sPrm)
-                        If nRtn = 0 AndAlso IsNumeric(sPrm) AndAlso CInt(sPrm) >= 5 Then
+                        If nRtn = 0 AndAlso IsNumeric(sPrm) AndAlso CInt(sPrm) >= C_DISPCOL_WIDTH_MIN Then
                             '保存してある列幅設定がある = その設定を優先する
                             .Width = CInt(sPrm)
                         End If
