@@ -310,7 +310,7 @@ EndSub:
         Com02_JudgeVBReportError(XlsxReport1, e)
 
     End Sub
-    Private Sub txtNoukiYmdFr_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtJyuYmdFr.Validated
+    Private Sub txtJyuYmdFr_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtJyuYmdFr.Validated
         With Me
             Dim tpFr As Ctl_GcColorDate
             Dim tpTo As Ctl_GcColorDate

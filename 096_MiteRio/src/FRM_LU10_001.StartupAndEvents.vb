@@ -382,7 +382,7 @@ Partial Public Class FRM_LU10_001
 
     End Sub
 
-    Private Sub txtTokskKbn5_KeyDown(sender As Object, e As KeyEventArgs) Handles radSimeType_Tuki.KeyDown, radSimeType_Syuu.KeyDown
+    Private Sub radSimeType_KeyDown(sender As Object, e As KeyEventArgs) Handles radSimeType_Tuki.KeyDown, radSimeType_Syuu.KeyDown
         If CtlDef.GetCustomControlIsDroppedDown(sender) = False Then
             Select Case e.KeyCode
 

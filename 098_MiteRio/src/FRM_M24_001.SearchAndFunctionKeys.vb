@@ -94,7 +94,7 @@ Partial Public Class FRM_M24_001
     '一覧部のキーダウン
     'IN:sender　：発生元コントロール
     'IN:e　　　：発生したキーイベント
-    Private Sub txtJigyouCd_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtItiranCd.KeyDown, txtItiranItakuCd.KeyDown, txtItiranNm.KeyDown, txtItiranItakuNm.KeyDown, txtItiranKanameigi.KeyDown, txtItiranBankCd.KeyDown, txtItiranBankKm.KeyDown, txtItiranSitenCd.KeyDown, txtItiranSitenKm.KeyDown, txtItiranKozaNo.KeyDown, cboItiranCombo.KeyDown, txtItiranYayoiHjo.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranBugyoHjo_i.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranHikiFileNm.KeyDown, txtItiranFbIraiCd.KeyDown
+    Private Sub txtItiran_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles txtItiranCd.KeyDown, txtItiranItakuCd.KeyDown, txtItiranNm.KeyDown, txtItiranItakuNm.KeyDown, txtItiranKanameigi.KeyDown, txtItiranBankCd.KeyDown, txtItiranBankKm.KeyDown, txtItiranSitenCd.KeyDown, txtItiranSitenKm.KeyDown, txtItiranKozaNo.KeyDown, cboItiranCombo.KeyDown, txtItiranYayoiHjo.KeyDown, txtItiranBugyoHjo.KeyDown, txtItiranBugyoHjo_i.KeyDown, txtItiranDaijinHjo.KeyDown, txtItiranHikiFileNm.KeyDown, txtItiranFbIraiCd.KeyDown
         FncItiranKeyDown(sender, e)
     End Sub
 
