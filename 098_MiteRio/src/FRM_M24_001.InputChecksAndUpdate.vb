@@ -704,7 +704,7 @@ Partial Public Class FRM_M24_001
 
                         ' A delete sends only the code. The other fields stay as Initialize left
                         ' them.
-                        wkKoza.CD = CStr(.Cells(i, 2).Text)
+                        wkKoza.CD = .Cells(i, 2).Text
 
                         If (wkKoza.KousinSiji = MstDef.defKousin.Add) Or (wkKoza.KousinSiji = MstDef.defKousin.Upd) Then
                             wkKoza.NM = .Cells(i, 3).Text
