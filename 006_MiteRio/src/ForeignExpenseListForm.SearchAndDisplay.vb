@@ -540,7 +540,7 @@ ExitRtn:
 
                         .Cells(intJ, C_DSN_COLS).Value = CStr(dr.Item("G_TANKA_FL"))
 
-                        '----- ADD 2019/06/11 課題対応(43歳) ------------------------------------------>>>>>
+                        '----- ADD 2019/06/11 ------------------------------------------>>>>>
                     Else
                         '商品
                         .Cells(intJ, enmCol.HinNm).Text = CStr(dr.Item("HIN_NM1")).Trim
@@ -554,7 +554,7 @@ ExitRtn:
                         .Cells(intJ, enmCol.Sonota).Value = CDec(dr.Item("SONOTA"))
 
                         .Cells(intJ, enmCol.HaifuKin).Value = CDec(dr.Item("HAIFU_KIN")) + CDec(dr.Item("ZEIOFF"))
-                        '----- ADD 2019/06/11 課題対応(43歳) ------------------------------------------<<<<<
+                        '----- ADD 2019/06/11 ------------------------------------------<<<<<
                     End If
 
                     'ProGridBar更新

@@ -281,10 +281,10 @@ Partial Module JournalWorkModule
                         .DENPYO_YMD = key.VoucherDate
                         .DENPYO_NO = key.VoucherNo
                         '借方
-                        'NO.2008020201　無記名定数対応 2024/10/28 CHANGE START
+                        '無記名定数対応 2024/10/28 CHANGE START
                         '大臣仕訳ワーク.M52_KARI_KMK設定必須化により, 以下の場合分けを上記処理に集約 ※最後の比較項目として追加.
                         If CStr(wkRow.Item("DENKU_CD")).Trim = "114" Then
-                            'NO.2008020201　無記名定数対応 2024/10/28 CHANGE END
+                            '無記名定数対応 2024/10/28 CHANGE END
                             'ｺｰﾄﾞ定数から伝表作成した場合(消費税仕訳では無いケース)
                             .KARI_KMK = CStr(wkRow.Item("M52_KARI_KMK")).Trim
 

@@ -281,21 +281,19 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" IKKATUZEI, ")
             w_Sql.AppendLine(" KAIK_IKKATUZEI, ")   ' Qインボイス制度対応
             w_Sql.AppendLine(" MIHA_IKKATUZEI, ")
-            'NO.597 START
             w_Sql.AppendLine(" HAIFU_KIN, ")
-            'NO.597 END
             ' 配賦単価端数処理対応 2021/09/24 Start
             w_Sql.AppendLine(" HAIFU_TANKA, ")
             w_Sql.AppendLine(" JUR_HAIFU_TANKA, ")
             ' 配賦単価端数処理対応 2021/09/24 End
             w_Sql.AppendLine(" GAI_TANKA, ")
             w_Sql.AppendLine(" GAI_KIN, ")
-            'CHG ST -> ED 2019/06/05 NO.1713 備考フィールドを拡張
-            'CHG ST 2018/04/16 NO.1317 備考フィールドを拡張
+            'CHG ST -> ED 2019/06/05 備考フィールドを拡張
+            'CHG ST 2018/04/16 備考フィールドを拡張
             w_Sql.AppendLine(" BIKOU, ")
             w_Sql.AppendLine(" BIKOU2, ")
             'CHG ED
-            'CHG ED 2019/06/05 NO.1713 備考フィールドを拡張
+            'CHG ED 2019/06/05 備考フィールドを拡張
             w_Sql.AppendLine(" SEI_DATA_NO, ")
             'Add 2014/08/27
             w_Sql.AppendLine(" CHECK_MK, ")
@@ -360,21 +358,19 @@ Partial Public Class CLS_D31_Sir
             w_Sql.AppendLine(" " & PI_BdStruct.IKKATUZEI & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.KAIK_IKKATUZEI & ", ")   ' Qインボイス制度対応
             w_Sql.AppendLine(" " & PI_BdStruct.MIHA_IKKATUZEI & ", ")
-            'NO.597 START
             w_Sql.AppendLine(" " & PI_BdStruct.HAIFU_KIN & ", ")
-            'NO.597 END
             ' 配賦単価端数処理対応 2021/09/24 Start
             w_Sql.AppendLine(" " & PI_BdStruct.HAIFU_TANKA & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.JUR_HAIFU_TANKA & ", ")
             ' 配賦単価端数処理対応 2021/09/24 End
             w_Sql.AppendLine(" " & PI_BdStruct.GAI_TANKA & ", ")
             w_Sql.AppendLine(" " & PI_BdStruct.GAI_KIN & ", ")
-            'CHG ST -> ED 2019/06/05 NO.1713 備考フィールドを拡張
-            'CHG ST 2018/04/16 NO.1317 備考フィールドを拡張
+            'CHG ST -> ED 2019/06/05 備考フィールドを拡張
+            'CHG ST 2018/04/16 備考フィールドを拡張
             w_Sql.AppendLine(" N'" & Com06_ForSql(PI_BdStruct.BIKOU, False) & "', ")
             w_Sql.AppendLine(" N'" & Com06_ForSql(PI_BdStruct.BIKOU2, False) & "', ")
             'CHG ED
-            'CHG ED 2019/06/05 NO.1713 備考フィールドを拡張
+            'CHG ED 2019/06/05 備考フィールドを拡張
 
             w_Sql.AppendLine(" " & PI_BdStruct.SEI_DATA_NO & ", ")
             'Add 2014/08/27

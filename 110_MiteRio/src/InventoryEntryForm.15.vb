@@ -53,7 +53,6 @@ Partial Public Class InventoryEntryForm
                 ' Count is read only when case counts are in use; otherwise it stays 0 and its
                 ' cell is never written.
                 If gunyUSE_IRISU_CASE = genmKyokaKbn.Ari Then
-                    'NO.3972
                     OldIrisu = SpdComm.GetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu)
                 End If
 
@@ -76,7 +75,6 @@ Partial Public Class InventoryEntryForm
                     ' applies. For example, -5 becomes 5 under a factor of 1, and 5 becomes -5
                     ' under -1.
                     OldIrisu = Math.Abs(OldIrisu) * m_Denku(wDenkuIdx).SUR_FUGO
-                    'NO.3972
                     SpdComm.SetCellValue_Decimal(spd1_Main, PI_FirstRow + .Fld(12).Dan, .Fld(12).Retu, OldIrisu)
 
                 End If

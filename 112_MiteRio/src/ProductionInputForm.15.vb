@@ -519,7 +519,7 @@ Partial Public Class ProductionInputForm
             '明細が登録される前のロット在庫一覧を取得
             For i = wArg.LotLst.Count - 1 To 0 Step -1
                 'まずはロットNo0は端数品のため参照には載せない
-                '連番０も除く（不具合Mantis0020443対応）
+                '連番０も除く
                 If wArg.LotLst(i).LOT_RENBAN = 0 Then
                     ' The ElseIf order matters. Renban 0, the old header lot and the lot now on
                     ' the header are removed before the stock test, even when one of them is the
@@ -529,7 +529,7 @@ Partial Public Class ProductionInputForm
                 ElseIf m_PrdOld.LOT_RENBAN <> 0 AndAlso wArg.LotLst(i).LOT_RENBAN = m_PrdOld.LOT_RENBAN Then
                     wArg.LotLst.RemoveAt(i)
                 ElseIf IsNumeric(lblLotRenban.Text) AndAlso wArg.LotLst(i).LOT_RENBAN = CInt(lblLotRenban.Text) Then
-                    '既に明細に登録されている場合も除く。（Mantis0021047対応）
+                    '既に明細に登録されている場合も除く。
                     wArg.LotLst.RemoveAt(i)
                 ElseIf gunyTANA_SUR_KBN = genmTanaSurKbn.Jur OrElse wArg.LotLst(i).JituSur <= 0 Then
                     ' This uses the same unit rule as the header list: drop lots with no actual
