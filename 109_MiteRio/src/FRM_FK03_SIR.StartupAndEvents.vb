@@ -97,10 +97,7 @@ Partial Public Class FRM_FK03_SIR
             If FK04.FK04_SetCombo_Jigyou(True, PO_ErrMsg, cboJigyou) < 0 Then Exit Function
 
             '****** 検索条件（伝票日付）の初期値 *******
-            m_sSearchYmd_1_Def = CType(
-                Com06.Com06_ToDate(FK01.gcnnMain.GetSvrTime(False).Substring(0, 7) & "/01", Com06.DATESTR_TYPE.SLASH_YMD).AddMonths(-1),
-                Date
-            ).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
+            m_sSearchYmd_1_Def = Com06.Com06_ToDate(FK01.gcnnMain.GetSvrTime(False).Substring(0, 7) & "/01", Com06.DATESTR_TYPE.SLASH_YMD).AddMonths(-1).ToString("yyyyMMdd", System.Globalization.DateTimeFormatInfo.InvariantInfo)
             ' The start default computed above is the first day of the month before the server's
             ' current month, as yyyyMMdd. For example, a server date in March gives the 1st of
             ' February, and one in January gives the 1st of December of the year before.
