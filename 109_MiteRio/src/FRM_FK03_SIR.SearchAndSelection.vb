@@ -590,7 +590,7 @@ Partial Public Class FRM_FK03_SIR
                     '   ボタンにフォーカスが残らない様に、
                     '   最後に検索条件１にフォーカスを持たせておく
                     '   -----------------------
-                    Me.SelectNextControl(CType(Me.pnlJoken1, Control), True, True, True, True)
+                    Me.SelectNextControl(Me.pnlJoken1, True, True, True, True)
                     ' ActiveControl can be Nothing here; the empty Catch absorbs that case.
                     Me.ActiveControl.Focus()
                 End If
