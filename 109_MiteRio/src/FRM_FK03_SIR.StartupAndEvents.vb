@@ -591,8 +591,8 @@ Partial Public Class FRM_FK03_SIR
                 For nClm As Integer = r.FirstColumn To r.LastColumn
                     With .Columns(nClm)
                         If .Visible Then
-                            If .Width < 5 Then
-                                .Width = 5
+                            If .Width < C_DISPCOL_WIDTH_MIN Then
+                                .Width = C_DISPCOL_WIDTH_MIN
                             End If
                         End If
                     End With
@@ -766,7 +766,7 @@ Partial Public Class FRM_FK03_SIR
                     If .Visible Then
                         If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(idxColumn, colIdx_FK03Sir).ToString, sIniVal) = 0 _
                             AndAlso IsNumeric(sIniVal) _
-                            AndAlso CInt(sIniVal) >= 5 Then
+                            AndAlso CInt(sIniVal) >= C_DISPCOL_WIDTH_MIN Then
                             .Width = CType(sIniVal, Integer)
                         End If
                     End If
