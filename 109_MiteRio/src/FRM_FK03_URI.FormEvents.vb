@@ -338,8 +338,8 @@ Partial Public Class FRM_FK03_URI
                     With .Columns(nCol)
                         ' A minimum of 5 stops a visible column from being dragged to nothing and
                         ' lost. Hidden columns are skipped so they stay hidden.
-                        If .Visible = True AndAlso .Width < 5.0F Then
-                            .Width = 5.0F
+                        If .Visible = True AndAlso .Width < C_DISPCOL_WIDTH_MIN Then
+                            .Width = C_DISPCOL_WIDTH_MIN
                         End If
                     End With
                 Next nCol
@@ -487,7 +487,7 @@ Partial Public Class FRM_FK03_URI
                         If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm _
                                 , "ColWidth_" & CType(i, FK03Uri.colIdx_FK03Uri).ToString, strValue _
                                 ) = 0 AndAlso
-                                IsNumeric(strValue) AndAlso CInt(strValue) >= 5 Then
+                                IsNumeric(strValue) AndAlso CInt(strValue) >= C_DISPCOL_WIDTH_MIN Then
                             .Width = CInt(strValue)
                         End If
                     End If
