@@ -580,7 +580,7 @@ Partial Public Class PaymentSlipSearchForm
             lstSkipControls.Add(txtInpmanCd.Name)
             ' This control gets its own shortcuts and is listed as skipped, so the form-wide pass
             ' below does not replace them.
-            Call CtlDef.SetShortcuts_Control(CType(txtInpmanCd, Control), GcShortcut1, Nothing, False)
+            Call CtlDef.SetShortcuts_Control(txtInpmanCd, GcShortcut1, Nothing, False)
 
             Call CtlDef.SetShortcuts(Me, GcShortcut1, lstSkipControls.ToArray, True)
 

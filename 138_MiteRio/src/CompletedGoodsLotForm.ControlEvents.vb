@@ -234,7 +234,7 @@ Partial Public Class CompletedGoodsLotForm
                 ' Names of the default conditions are also refused, because they cannot be reused
                 ' as user names.
                 For intCnt As Integer = 0 To m_defaultJoken.Count - 1
-                    If strInputJokenNm = CType(m_defaultJoken(intCnt), String) Then
+                    If strInputJokenNm = m_defaultJoken(intCnt) Then
                         '同じ条件名は登録できない（初期表示条件は除外）
                         MessageBox.Show("同じ条件名で登録はできません" _
                                                 , "生産明細表" _
@@ -318,7 +318,7 @@ Partial Public Class CompletedGoodsLotForm
 
             ' The deleted name cannot stay selected, so the screen falls back to the first default
             ' condition.
-            JokenSelectChanged(CType(m_defaultJoken(0), String))
+            JokenSelectChanged(m_defaultJoken(0))
 
         Catch ex As Exception
             Dim sf As StackFrame = New StackTrace().GetFrame(0)
