@@ -485,8 +485,8 @@ Partial Public Class PaymentSlipSearchForm
                     With .Columns(i)
                         ' Visible columns cannot be dragged below 5 pixels, so they cannot
                         ' disappear. Hidden columns are left as they are.
-                        If .Visible AndAlso .Width < 5 Then
-                            .Width = 5
+                        If .Visible AndAlso .Width < C_DISPCOL_WIDTH_MIN Then
+                            .Width = C_DISPCOL_WIDTH_MIN
                         End If
                     End With
                 Next

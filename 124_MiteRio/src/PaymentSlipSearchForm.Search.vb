@@ -29,7 +29,7 @@ Partial Public Class PaymentSlipSearchForm
             ' key suffix is the enum member name for the column index, or the bare number when the
             ' enum has no member for it.
             If (Com05_IniGet(gstrMyPgIniFullPath, m_sIniSectionNm, "ColWidth_" & CType(ii, FK03Sha.colIdx_FK03Sha).ToString, sTemp) = Com01Def.Com01Err.Ok) _
-              AndAlso IsNumeric(sTemp) AndAlso (CInt(sTemp) >= 5) Then
+              AndAlso IsNumeric(sTemp) AndAlso (CInt(sTemp) >= C_DISPCOL_WIDTH_MIN) Then
               .Columns(ii).Width = CInt(sTemp)
             End If
           End If

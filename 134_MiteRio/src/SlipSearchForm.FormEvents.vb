@@ -305,7 +305,7 @@ Partial Public Class SlipSearchForm
                             ' A visible column dragged narrower than 5 is set back to 5. This is
                             ' the same lower bound RestoreColWidth accepts, so a column cannot be
                             ' shrunk out of reach. Hidden columns are not touched.
-                            If .Width < 5 Then .Width = 5
+                            If .Width < C_DISPCOL_WIDTH_MIN Then .Width = C_DISPCOL_WIDTH_MIN
                         End If
                     End With
                 Next nColIdx
@@ -466,7 +466,7 @@ Partial Public Class SlipSearchForm
                             ' when the read returns 0, the value is numeric and it is at least 5.
                             ' Hidden columns keep their current width.
                             If Com05_IniGet(FK01.gstrMyPgIniFullPath, m_sIniSectionNm, C_COLWIDTH & CType(nColIdx, FK03Nsk.colIdx_FK03Nsk).ToString(), sData) = 0 _
-                            AndAlso IsNumeric(sData) AndAlso CInt(sData) >= 5 Then
+                            AndAlso IsNumeric(sData) AndAlso CInt(sData) >= C_DISPCOL_WIDTH_MIN Then
                                 .Width = CInt(sData)
                             End If
                         End If
