@@ -425,7 +425,7 @@ Partial Public Class CompletedGoodsLotForm
     ''' Compared as text. An empty To counts as less than any non-empty From, so it is filled with
     ''' From. An empty From changes nothing.
     ''' </summary>
-    Private Sub txtMitNoFr_Validated(sender As Object, e As EventArgs) Handles txtDenNoFr.Validated
+    Private Sub txtDenNoFr_Validated(sender As Object, e As EventArgs) Handles txtDenNoFr.Validated
         If txtDenNoTo.Text < Me.txtDenNoFr.Text Then
             txtDenNoTo.Text = Me.txtDenNoFr.Text
         End If
@@ -470,7 +470,7 @@ Partial Public Class CompletedGoodsLotForm
     ''' Dates are compared as trimmed text, and only the To side is raised. An empty To is filled
     ''' with From.
     ''' </summary>
-    Private Sub txtNoukiYmdFr_Validated(sender As Object, e As EventArgs) Handles txtChgYmdFr.Validated
+    Private Sub txtChgYmdFr_Validated(sender As Object, e As EventArgs) Handles txtChgYmdFr.Validated
         With txtChgYmdFr
             With txtChgYmdTo
                 If Trim(.Text) < Trim(txtChgYmdFr.Text) Then
