@@ -1,4 +1,0 @@
-Partial Class LedgerSearchForm
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class BannerProductSearchForm
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class CompletedGoodsLotForm
-    Inherits System.Windows.Forms.Form
-
-End Class
