@@ -154,7 +154,7 @@ Partial Public Class ProductionSearchForm
             ' last argument.
             lstExceptionControls.Add(Me.txtInpmanCd.Name)
 
-            CtlDef.SetShortcuts_Control(CType(txtInpmanCd, Control), GcShortcut1, Nothing, False)
+            CtlDef.SetShortcuts_Control(txtInpmanCd, GcShortcut1, Nothing, False)
 
             CtlDef.SetShortcuts(Me, GcShortcut1, lstExceptionControls.ToArray(), True)
 
