@@ -319,7 +319,7 @@ Partial Public Class ProductionSearchForm
 
             ds = New DataSet
             Dim ret As Com01Def.Com01Err = gcnnMain.ExecuteAdapter(sSql, ds, "")
-            If CInt(ret) <> 0 Then
+            If ret <> Com01Def.Com01Err.Ok Then
                 ' Com01Err.Inv means no matching row and maps to 15. Any other failure stays -255
                 ' with a message.
                 If ret = Com01Def.Com01Err.Inv Then

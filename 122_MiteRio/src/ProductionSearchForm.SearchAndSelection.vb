@@ -191,7 +191,7 @@ Partial Public Class ProductionSearchForm
                     If .Visible Then
                         ' The INI key uses the enum member name, e.g. "ColWidth_" plus the name
                         ' for index 3. Renaming a member orphans its saved width.
-                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, FK03Prd.colIdx_FK03Prd).ToString, strColWidth) = 0 Then
+                        If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.m_sIniSectionNm, "ColWidth_" + CType(lngColIdx, FK03Prd.colIdx_FK03Prd).ToString, strColWidth) = C_NORMAL Then
                             ' Non-numeric or sub-5 values keep the designer width. A numeric value
                             ' too large for Integer makes CInt throw and ends the loop through the
                             ' Catch.
