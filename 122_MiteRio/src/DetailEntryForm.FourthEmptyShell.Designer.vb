@@ -1,4 +1,0 @@
-Partial Class DetailEntryForm
-    Inherits System.Windows.Forms.Form
-
-End Class
