@@ -215,19 +215,16 @@ Partial Public Class FRM_D73_001
                 ' Order matters: the whole sheet gets the text style first, then the later
                 ' assignments override single columns.
                 .Cells(0, 0, .RowCount - 1, .ColumnCount - 1).StyleName = C_STYLENAME_TEXT   '基本テキスト型
-                .Cells(0, 3, .RowCount - 1, 3).StyleName = C_STYLENAME_TEXT_CENTER           '振込日テキスト型
-                ' C_DSN_COLS_irainin_tesu_ari (11) and C_DSN_COLS_koza_tesu_ari (15) also serve as
-                ' grid column indices, here and in the fill loop. Changing a report column count
-                ' also moves the bank code and account type columns in the grid.
-                .Cells(0, C_DSN_COLS_irainin_tesu_ari, .RowCount - 1, C_DSN_COLS_irainin_tesu_ari).StyleName = C_STYLENAME_TEXT_CENTER '銀行コード
-                .Cells(0, 13, .RowCount - 1, 13).StyleName = C_STYLENAME_TEXT_CENTER
-                .Cells(0, C_DSN_COLS_koza_tesu_ari, .RowCount - 1, C_DSN_COLS_koza_tesu_ari).StyleName = C_STYLENAME_TEXT_CENTER '口座種別
-                .Cells(0, 4, .RowCount - 1, 4).StyleName = C_STYLENAME_CURRENCY             '金額型
-                .Cells(0, 5, .RowCount - 1, 5).StyleName = C_STYLENAME_CURRENCY             '金額型
-                .Cells(0, 6, .RowCount - 1, 6).StyleName = C_STYLENAME_CURRENCY             '金額型
-                .Cells(0, 7, .RowCount - 1, 7).StyleName = C_STYLENAME_CURRENCY             '金額型
-                .Cells(0, 8, .RowCount - 1, 8).StyleName = C_STYLENAME_CURRENCY             '金額型
-                .Cells(0, 9, .RowCount - 1, 9).StyleName = C_STYLENAME_CURRENCY             '金額型
+                .Cells(0, ColIdx1.FURI_YMD, .RowCount - 1, ColIdx1.FURI_YMD).StyleName = C_STYLENAME_TEXT_CENTER           '振込日テキスト型
+                .Cells(0, ColIdx1.BANK_CD, .RowCount - 1, ColIdx1.BANK_CD).StyleName = C_STYLENAME_TEXT_CENTER '銀行コード
+                .Cells(0, ColIdx1.SITEN_CD, .RowCount - 1, ColIdx1.SITEN_CD).StyleName = C_STYLENAME_TEXT_CENTER
+                .Cells(0, ColIdx1.KOZA_SYU, .RowCount - 1, ColIdx1.KOZA_SYU).StyleName = C_STYLENAME_TEXT_CENTER '口座種別
+                .Cells(0, ColIdx1.FURI_KIN, .RowCount - 1, ColIdx1.FURI_KIN).StyleName = C_STYLENAME_CURRENCY             '金額型
+                .Cells(0, ColIdx1.TESU_KIN, .RowCount - 1, ColIdx1.TESU_KIN).StyleName = C_STYLENAME_CURRENCY             '金額型
+                .Cells(0, ColIdx1.NEBI_KIN, .RowCount - 1, ColIdx1.NEBI_KIN).StyleName = C_STYLENAME_CURRENCY             '金額型
+                .Cells(0, ColIdx1.NYU_TOTAL_KIN, .RowCount - 1, ColIdx1.NYU_TOTAL_KIN).StyleName = C_STYLENAME_CURRENCY             '金額型
+                .Cells(0, ColIdx1.KAISYU_KIN, .RowCount - 1, ColIdx1.KAISYU_KIN).StyleName = C_STYLENAME_CURRENCY             '金額型
+                .Cells(0, ColIdx1.SA_KIN, .RowCount - 1, ColIdx1.SA_KIN).StyleName = C_STYLENAME_CURRENCY             '金額型
 
                 i = 0
                 For r As Integer = 0 To m_dtFB.Rows.Count - 1
@@ -237,28 +234,28 @@ Partial Public Class FRM_D73_001
                     SetCellState(spd1_Sheet1, i, 0, i, .ColumnCount - 1, genmCellState.UnEditable_Skip)
 
                     '編集セル設定
-                    SetCellState(spd1_Sheet1, i, 5, genmCellState.Editable_NoSkip)
-                    SetCellState(spd1_Sheet1, i, 6, genmCellState.Editable_NoSkip)
+                    SetCellState(spd1_Sheet1, i, ColIdx1.TESU_KIN, genmCellState.Editable_NoSkip)
+                    SetCellState(spd1_Sheet1, i, ColIdx1.NEBI_KIN, genmCellState.Editable_NoSkip)
 
                     '得意先コード
-                    .Cells(i, 0).Text = CStr(dr("TOKSK_CD")).Trim
+                    .Cells(i, ColIdx1.TOKSK_CD).Text = CStr(dr("TOKSK_CD")).Trim
                     If CStr(dr("TOKSK_CD")).Trim = "" Then
-                        SetCellState(spd1_Sheet1, i, 0, genmCellState.Editable_NoSkip)
+                        SetCellState(spd1_Sheet1, i, ColIdx1.TOKSK_CD, genmCellState.Editable_NoSkip)
                     End If
 
                     '得意先名 検索に失敗した場合は空白 スプレッドに登録している
-                    .Cells(i, 1).Text = CStr(dr("TOKSK_NM")).Trim
+                    .Cells(i, ColIdx1.TOKSK_NM).Text = CStr(dr("TOKSK_NM")).Trim
 
                     If CStr(dr("TOKSK_CD")).Trim <> "" Then
                         ' Only rows with a customer code get the target checkbox, checked when
                         ' TAISYO_FL = 1. Rows without a code get an editable code cell instead and
                         ' cannot be checked.
-                        .Cells(i, 2).StyleName = C_STYLENAME_CHECK
-                        SetCellState(spd1_Sheet1, i, 2, genmCellState.Editable_NoSkip)
-                        .Cells(i, 2).Value = (CInt(dr("TAISYO_FL")) = 1)
+                        .Cells(i, ColIdx1.TAISYO_FL).StyleName = C_STYLENAME_CHECK
+                        SetCellState(spd1_Sheet1, i, ColIdx1.TAISYO_FL, genmCellState.Editable_NoSkip)
+                        .Cells(i, ColIdx1.TAISYO_FL).Value = (CInt(dr("TAISYO_FL")) = 1)
                     End If
 
-                    .Cells(i, 3).Text = Com06_DayFmt(CStr(dr("FURI_YMD")).Trim)
+                    .Cells(i, ColIdx1.FURI_YMD).Text = Com06_DayFmt(CStr(dr("FURI_YMD")).Trim)
 
                     '振込日が入力月範囲外の時
                     If (FK01.gunyINP_MIN_YMD.Trim <> "" AndAlso CStr(dr("FURI_YMD")).Trim < FK01.gunyINP_MIN_YMD.Trim) OrElse (FK01.gunyINP_MAX_YMD.Trim <> "" AndAlso FK01.gunyINP_MAX_YMD.Trim < CStr(dr("FURI_YMD")).Trim) Then
@@ -272,27 +269,27 @@ Partial Public Class FRM_D73_001
 
                     ' CDec, CStr and CInt throw on a DBNull field. That ends the fill in the
                     ' Catch, with the earlier rows already in the grid.
-                    .Cells(i, 4).Value = CDec(dr("FURI_KIN"))
-                    .Cells(i, 5).Value = CDec(dr("TESU_KIN"))
-                    .Cells(i, 6).Value = CDec(dr("NEBI_KIN"))
-                    .Cells(i, 7).Value = CDec(dr("NYU_TOTAL_KIN"))
-                    .Cells(i, 8).Value = CDec(dr("KAISYU_KIN"))
-                    .Cells(i, 9).Value = CDec(dr("SA_KIN"))
+                    .Cells(i, ColIdx1.FURI_KIN).Value = CDec(dr("FURI_KIN"))
+                    .Cells(i, ColIdx1.TESU_KIN).Value = CDec(dr("TESU_KIN"))
+                    .Cells(i, ColIdx1.NEBI_KIN).Value = CDec(dr("NEBI_KIN"))
+                    .Cells(i, ColIdx1.NYU_TOTAL_KIN).Value = CDec(dr("NYU_TOTAL_KIN"))
+                    .Cells(i, ColIdx1.KAISYU_KIN).Value = CDec(dr("KAISYU_KIN"))
+                    .Cells(i, ColIdx1.SA_KIN).Value = CDec(dr("SA_KIN"))
 
                     '依頼人名
-                    .Cells(i, 10).Text = CStr(dr("IRAININ_NM")).Trim
+                    .Cells(i, ColIdx1.IRAININ_NM).Text = CStr(dr("IRAININ_NM")).Trim
                     '銀行コード
-                    .Cells(i, C_DSN_COLS_irainin_tesu_ari).Text = CStr(dr("BANK_CD")).Trim
+                    .Cells(i, ColIdx1.BANK_CD).Text = CStr(dr("BANK_CD")).Trim
                     '口座情報
-                    .Cells(i, C_DSN_COLS_koza_tesu_nasi).Text = CStr(dr("BANK_KM")).Trim '銀行名
-                    .Cells(i, 13).Text = CStr(dr("SITEN_CD")).Trim '支店コード
-                    .Cells(i, 14).Text = CStr(dr("SITEN_KM")).Trim '支店名
+                    .Cells(i, ColIdx1.BANK_KM).Text = CStr(dr("BANK_KM")).Trim '銀行名
+                    .Cells(i, ColIdx1.SITEN_CD).Text = CStr(dr("SITEN_CD")).Trim '支店コード
+                    .Cells(i, ColIdx1.SITEN_KM).Text = CStr(dr("SITEN_KM")).Trim '支店名
                     ' KOZA_SYU_FL = 1 shows "普". Any other value shows "当".
-                    .Cells(i, C_DSN_COLS_koza_tesu_ari).Text = If(CInt(dr("KOZA_SYU_FL")) = 1, "普", "当") '口座種別
-                    .Cells(i, 16).Text = CStr(dr("KOZA_NO")).Trim '口座番号
+                    .Cells(i, ColIdx1.KOZA_SYU).Text = If(CInt(dr("KOZA_SYU_FL")) = 1, "普", "当") '口座種別
+                    .Cells(i, ColIdx1.KOZA_NO).Text = CStr(dr("KOZA_NO")).Trim '口座番号
 
-                    .Cells(i, 17).Text = CStr(dr("BIKOU")).Trim '備考
-                    .Cells(i, 18).Text = CStr(dr("FB_FILE_NM")).Trim 'FBファイル名
+                    .Cells(i, ColIdx1.BIKOU).Text = CStr(dr("BIKOU")).Trim '備考
+                    .Cells(i, ColIdx1.FB_FILE_NM).Text = CStr(dr("FB_FILE_NM")).Trim 'FBファイル名
 
                     i += 1
 

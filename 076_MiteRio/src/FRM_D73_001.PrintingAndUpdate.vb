@@ -457,13 +457,13 @@ PrintData_End:
 
                     ' An empty cell gives 0 in CDec and False in CBool, so it counts as a
                     ' non-target row worth 0.
-                    TotalFuri += CDec(.Cells(i, 4).Value)
+                    TotalFuri += CDec(.Cells(i, ColIdx1.FURI_KIN).Value)
                     TotalCnt += 1
-                    If Not CBool(.Cells(i, 2).Value) Then
-                        TotalFuri_UnSelected += CDec(.Cells(i, 4).Value)
+                    If Not CBool(.Cells(i, ColIdx1.TAISYO_FL).Value) Then
+                        TotalFuri_UnSelected += CDec(.Cells(i, ColIdx1.FURI_KIN).Value)
                         TotalCnt_UnSelected += 1
                     Else
-                        TotalFuri_Selected += CDec(.Cells(i, 4).Value)
+                        TotalFuri_Selected += CDec(.Cells(i, ColIdx1.FURI_KIN).Value)
                         TotalCnt_Selected += 1
                     End If
 

@@ -36,10 +36,10 @@ Partial Public Class FRM_D73_001
         Dim blnValue As Boolean ' チェックボックスの値
 
         '対象列のみ実行 (指定列のみにすると読込だけでEventが発生といった誤動作がある為)
-        If e.Column <> 2 Then Exit Sub
+        If e.Column <> ColIdx1.TAISYO_FL Then Exit Sub
 
         '対象区分の設定をメモリテーブルに反映
-        blnValue = CBool(Me.spd1_Sheet1.Cells(e.Row, 2).Value)  '現在の値
+        blnValue = CBool(Me.spd1_Sheet1.Cells(e.Row, ColIdx1.TAISYO_FL).Value)  '現在の値
 
         If blnValue Then
             m_dtFB.Rows(e.Row).Item("TAISYO_FL") = 1
@@ -245,12 +245,12 @@ Partial Public Class FRM_D73_001
         End If
 
         Select Case m_curCol
-            Case 0
+            Case ColIdx1.TOKSK_CD
                 Me.txtItiranCd.orgTargetMaster = Ctl_GcCdBox.CdBoxMstType.Seqsk
                 m_curEditor = Me.txtItiranCd
             ' Fee and discount accept whole numbers from 0 up to eleven nines, shown with comma
             ' grouping.
-            Case 5, 6
+            Case ColIdx1.TESU_KIN, ColIdx1.NEBI_KIN
                 With Me.txtItiranNum
                     .MinValue = 0
                     .MaxValue = 99999999999
@@ -346,7 +346,7 @@ Partial Public Class FRM_D73_001
                     ' Lookups, remarks and totals are recalculated only when the text really
                     ' changed.
                     Select Case m_curCol
-                        Case 0
+                        Case ColIdx1.TOKSK_CD
                             Me.txtItiranCd.CdCheck()
                             ' A blank code after CdCheck clears the name and outstanding amount,
                             ' and turns the target cell back into plain, non-editable, skipped
@@ -354,15 +354,15 @@ Partial Public Class FRM_D73_001
                             If Me.txtItiranCd.Text.Trim <> "" Then
 
                                 '得意先マスタの値を反映
-                                .Cells(m_curRow, 1).Text = Me.txtItiranCd.usrSeqsk.TOKSK_NM1.Trim & " " & Me.txtItiranCd.usrSeqsk.TOKSK_NM2.Trim
+                                .Cells(m_curRow, ColIdx1.TOKSK_NM).Text = Me.txtItiranCd.usrSeqsk.TOKSK_NM1.Trim & " " & Me.txtItiranCd.usrSeqsk.TOKSK_NM2.Trim
                                 '「対象」スタイルをチェックボックスに
-                                .Cells(m_curRow, 2).StyleName = C_STYLENAME_CHECK
-                                SetCellState(Me.spd1_Sheet1, m_curRow, 2, genmCellState.Editable_NoSkip)
-                                .Cells(m_curRow, 2).Value = True '初期値は対象
+                                .Cells(m_curRow, ColIdx1.TAISYO_FL).StyleName = C_STYLENAME_CHECK
+                                SetCellState(Me.spd1_Sheet1, m_curRow, ColIdx1.TAISYO_FL, genmCellState.Editable_NoSkip)
+                                .Cells(m_curRow, ColIdx1.TAISYO_FL).Value = True '初期値は対象
 
                                 ' The payment date in column 3, without slashes, is the reference
                                 ' date for the outstanding amount.
-                                Dim strNyukinbiDt As String = .Cells(m_curRow, 3).Text.Replace("/", "") '入金日文字列
+                                Dim strNyukinbiDt As String = .Cells(m_curRow, ColIdx1.FURI_YMD).Text.Replace("/", "") '入金日文字列
                                 Dim decKaisyu_kin As Decimal
 
                                 '要回収金額の取得
@@ -370,56 +370,56 @@ Partial Public Class FRM_D73_001
                                     decKaisyu_kin = 0
                                 End If
 
-                                .Cells(m_curRow, 8).Value = decKaisyu_kin
+                                .Cells(m_curRow, ColIdx1.KAISYU_KIN).Value = decKaisyu_kin
 
                             Else
-                                .Cells(m_curRow, 1).Text = ""
-                                .Cells(m_curRow, 2).StyleName = C_STYLENAME_TEXT
-                                .Cells(m_curRow, 2).Text = ""
-                                SetCellState(Me.spd1_Sheet1, m_curRow, 2, genmCellState.UnEditable_Skip)
+                                .Cells(m_curRow, ColIdx1.TOKSK_NM).Text = ""
+                                .Cells(m_curRow, ColIdx1.TAISYO_FL).StyleName = C_STYLENAME_TEXT
+                                .Cells(m_curRow, ColIdx1.TAISYO_FL).Text = ""
+                                SetCellState(Me.spd1_Sheet1, m_curRow, ColIdx1.TAISYO_FL, genmCellState.UnEditable_Skip)
 
-                                .Cells(m_curRow, 8).Value = 0
+                                .Cells(m_curRow, ColIdx1.KAISYU_KIN).Value = 0
                             End If
                             '変更があった時のみ更新
-                            m_dtFB.Rows(m_curRow).Item("TOKSK_CD") = .Cells(m_curRow, 0).Text
-                            m_dtFB.Rows(m_curRow).Item("TOKSK_NM") = .Cells(m_curRow, 1).Text
-                            m_dtFB.Rows(m_curRow).Item("TAISYO_FL") = If(CBool(.Cells(m_curRow, 2).Value) = True, 1, 0)
-                            m_dtFB.Rows(m_curRow).Item("KAISYU_KIN") = CDec(.Cells(m_curRow, 8).Value)
+                            m_dtFB.Rows(m_curRow).Item("TOKSK_CD") = .Cells(m_curRow, ColIdx1.TOKSK_CD).Text
+                            m_dtFB.Rows(m_curRow).Item("TOKSK_NM") = .Cells(m_curRow, ColIdx1.TOKSK_NM).Text
+                            m_dtFB.Rows(m_curRow).Item("TAISYO_FL") = If(CBool(.Cells(m_curRow, ColIdx1.TAISYO_FL).Value) = True, 1, 0)
+                            m_dtFB.Rows(m_curRow).Item("KAISYU_KIN") = CDec(.Cells(m_curRow, ColIdx1.KAISYU_KIN).Value)
 
                             ' Remarks are rebuilt only after the row fields are written. Columns
                             ' 17 and 9 are then read back from the row.
                             pr_row = m_dtFB.Rows(m_curRow)
                             Set_BikouString(pr_row)
-                            .Cells(m_curRow, 17).Value = CStr(m_dtFB.Rows(m_curRow).Item("BIKOU"))
+                            .Cells(m_curRow, ColIdx1.BIKOU).Value = CStr(m_dtFB.Rows(m_curRow).Item("BIKOU"))
 
-                            .Cells(m_curRow, 9).Value = CDec(m_dtFB.Rows(m_curRow).Item("SA_KIN"))
+                            .Cells(m_curRow, ColIdx1.SA_KIN).Value = CDec(m_dtFB.Rows(m_curRow).Item("SA_KIN"))
 
                             '合計行再取得
                             RefreshTotal()
 
-                        Case 5, 6
+                        Case ColIdx1.TESU_KIN, ColIdx1.NEBI_KIN
                             '手数料,値引きの処理
                             Dim decRyogaeKin As Decimal '両替金額
                             Dim decTesuKin As Decimal '手数料金額
                             Dim decNebiKin As Decimal '値引き金額
 
                             '納付額合計の算出
-                            decRyogaeKin = CDec(spd1_Sheet1.Cells(m_curRow, 4).Value)
-                            decTesuKin = CDec(spd1_Sheet1.Cells(m_curRow, 5).Value)
-                            decNebiKin = CDec(spd1_Sheet1.Cells(m_curRow, 6).Value)
-                            spd1_Sheet1.Cells(m_curRow, 7).Value = decRyogaeKin + decTesuKin + decNebiKin
+                            decRyogaeKin = CDec(spd1_Sheet1.Cells(m_curRow, ColIdx1.FURI_KIN).Value)
+                            decTesuKin = CDec(spd1_Sheet1.Cells(m_curRow, ColIdx1.TESU_KIN).Value)
+                            decNebiKin = CDec(spd1_Sheet1.Cells(m_curRow, ColIdx1.NEBI_KIN).Value)
+                            spd1_Sheet1.Cells(m_curRow, ColIdx1.NYU_TOTAL_KIN).Value = decRyogaeKin + decTesuKin + decNebiKin
 
                             ' The fee and discount are saved together, whichever of the two
                             ' columns was edited.
-                            m_dtFB.Rows(m_curRow).Item("TESU_KIN") = CDec(.Cells(m_curRow, 5).Value)
-                            m_dtFB.Rows(m_curRow).Item("NEBI_KIN") = CDec(.Cells(m_curRow, 6).Value)
-                            m_dtFB.Rows(m_curRow).Item("NYU_TOTAL_KIN") = CDec(.Cells(m_curRow, 7).Value)
+                            m_dtFB.Rows(m_curRow).Item("TESU_KIN") = CDec(.Cells(m_curRow, ColIdx1.TESU_KIN).Value)
+                            m_dtFB.Rows(m_curRow).Item("NEBI_KIN") = CDec(.Cells(m_curRow, ColIdx1.NEBI_KIN).Value)
+                            m_dtFB.Rows(m_curRow).Item("NYU_TOTAL_KIN") = CDec(.Cells(m_curRow, ColIdx1.NYU_TOTAL_KIN).Value)
 
                             pr_row = m_dtFB.Rows(m_curRow)
                             Set_BikouString(pr_row)
-                            .Cells(m_curRow, 17).Value = CStr(m_dtFB.Rows(m_curRow).Item("BIKOU"))
+                            .Cells(m_curRow, ColIdx1.BIKOU).Value = CStr(m_dtFB.Rows(m_curRow).Item("BIKOU"))
 
-                            .Cells(m_curRow, 9).Value = CDec(m_dtFB.Rows(m_curRow).Item("SA_KIN"))
+                            .Cells(m_curRow, ColIdx1.SA_KIN).Value = CDec(m_dtFB.Rows(m_curRow).Item("SA_KIN"))
 
                             '合計行再取得
                             RefreshTotal()
