@@ -254,7 +254,7 @@ Partial Public Class FRM_D73_001
                 With Me.txtItiranNum
                     .MinValue = 0
                     .MaxValue = 99999999999
-                    .SetInputFields(C_DSN_COLS_irainin_tesu_ari, 0, "")
+                    .SetInputFields(11, 0, "")
                     .SetDisplayFields(0, ",")
                 End With
                 m_curEditor = Me.txtItiranNum
