@@ -38,7 +38,7 @@ Partial Public Class frmSysMenu
                 If btn.Name = c.Name Then
                     ' The clicked button is matched by Name and gets the dark selected colour.
                     ' Every other control in the panel resets to SteelBlue.
-                    c.BackColor = Color.FromArgb(CType(CType(40, Byte), Integer), CType(CType(74, Byte), Integer), CType(CType(102, Byte), Integer))
+                    c.BackColor = Color.FromArgb(40, 74, 102)
                 Else
                     c.BackColor = Color.SteelBlue
                 End If
