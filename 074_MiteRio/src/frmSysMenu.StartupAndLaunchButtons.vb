@@ -187,7 +187,7 @@ Partial Public Class frmSysMenu
             End If
 
             For intLOOP As Integer = 0 To tabMenu.TabPages.Count - 1
-                objTabPage = CType(tabMenu.TabPages(intLOOP), TabPage)
+                objTabPage = tabMenu.TabPages(intLOOP)
 
                 If SetSyoriBtn_Saiki(objTabPage, PO_ErrMsg) < 0 Then
                     Exit Function
@@ -195,7 +195,7 @@ Partial Public Class frmSysMenu
             Next
 
             For intLOOP As Integer = 0 To TabTyouhyou.TabPages.Count - 1
-                objTabPage = CType(TabTyouhyou.TabPages(intLOOP), TabPage)
+                objTabPage = TabTyouhyou.TabPages(intLOOP)
 
                 If SetSyoriBtn_Saiki(objTabPage, PO_ErrMsg) < 0 Then
                     Exit Function
