@@ -208,8 +208,8 @@ Partial Public Class FRM_FK03_MIT
 				For columnIndex As Integer = extents.FirstColumn To extents.LastColumn
 					With .Columns(columnIndex)
 						If .Visible Then
-							If .Width < 5 Then
-								.Width = 5
+							If .Width < C_DISPCOL_WIDTH_MIN Then
+								.Width = C_DISPCOL_WIDTH_MIN
 							End If
 						End If
 					End With
@@ -346,7 +346,7 @@ Partial Public Class FRM_FK03_MIT
 					If .Visible Then
 						If Com05_IniGet(gstrMyPgIniFullPath ,  m_sIniSectionNm ,  "ColWidth_" & CType(ixHyoji, FK03Mit.colIdx_FK03Mit).ToString , sValue) = 0 Then
 							If IsNumeric(sValue) Then
-								If CInt(sValue) >= 5 Then
+								If CInt(sValue) >= C_DISPCOL_WIDTH_MIN Then
 									.Width = CInt(sValue)
 								End If
 							End If
