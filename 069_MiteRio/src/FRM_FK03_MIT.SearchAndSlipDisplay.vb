@@ -422,32 +422,32 @@ Partial Public Class FRM_FK03_MIT
                 With m_ds.Tables(0).Rows(i)
                     ' A nonzero LOG_FL marks column 0 with ■.
                     If CInt(.Item("LOG_FL")) = 0 Then
-                        spd1_Main.Cells(i, 0).Value = ""
+                        spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.LOG_FL).Value = ""
                     Else
-                        spd1_Main.Cells(i, 0).Value = "■"
+                        spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.LOG_FL).Value = "■"
                     End If
-                    spd1_Main.Cells(i, 1).Value = CStr(.Item("MIT_NO"))
-                    spd1_Main.Cells(i, 2).Value = Com06_DayFmt(CStr(.Item("DEN_YMD")))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_MIT_NO).Value = CStr(.Item("MIT_NO"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_DEN_YMD).Value = Com06_DayFmt(CStr(.Item("DEN_YMD")))
                     ' A state outside these three leaves column 3 blank.
                     m_State = CType(CInt(.Item("MIT_STATE")), FkDef.genmMitState)
                     Select Case m_State
                         Case FkDef.genmMitState.Mitumori
-                            spd1_Main.Cells(i, 3).Value = "見積"
+                            spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_MIT_STATE).Value = "見積"
                         Case FkDef.genmMitState.Sittyu
-                            spd1_Main.Cells(i, 3).Value = "失注"
+                            spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_MIT_STATE).Value = "失注"
                         Case FkDef.genmMitState.KariMitumori
-                            spd1_Main.Cells(i, 3).Value = "仮見積"
+                            spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_MIT_STATE).Value = "仮見積"
                     End Select
-                    spd1_Main.Cells(i, 4).Value = CStr(.Item("KENMEI"))
-                    spd1_Main.Cells(i, 5).Value = CStr(.Item("TOKSK_CD"))
-                    spd1_Main.Cells(i, 6).Value = CStr(.Item("TOKSK_NM1"))
-                    spd1_Main.Cells(i, 7).Value = CStr(.Item("NOUNYU_NM1"))
-                    spd1_Main.Cells(i, 8).Value = CStr(.Item("GOTANTOU"))
-                    spd1_Main.Cells(i, 9).Value = CStr(.Item("TAN_RM"))
-                    spd1_Main.Cells(i, 10).Value = CInt(.Item("LINE_CNT"))
-                    spd1_Main.Cells(i, 11).Value = CDec(.Item("TOTAL_KIN"))
-                    spd1_Main.Cells(i, 12).Value = CStr(.Item("INPMAN_RM"))
-                    spd1_Main.Cells(i, 13).Value = CStr(.Item("CHG_YMD"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_KENMEI).Value = CStr(.Item("KENMEI"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_TOKSK_CD).Value = CStr(.Item("TOKSK_CD"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_TOKSK_NM1).Value = CStr(.Item("TOKSK_NM1"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_NOUNYU_NM1).Value = CStr(.Item("NOUNYU_NM1"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_GOTANTOU).Value = CStr(.Item("GOTANTOU"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.TAN_RM).Value = CStr(.Item("TAN_RM"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_LINE_CNT).Value = CInt(.Item("LINE_CNT"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_TOTAL_KIN).Value = CDec(.Item("TOTAL_KIN"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.INPMAN_RM).Value = CStr(.Item("INPMAN_RM"))
+                    spd1_Main.Cells(i, FK03Mit.colIdx_FK03Mit.D01_CHG_YMD).Value = CStr(.Item("CHG_YMD"))
                 End With
             Next
 
