@@ -17,7 +17,7 @@ Partial Public Class FRM_FK03_MIT
 	''' Each shortcut works only while its button is enabled, and moves focus to that button before
 	''' acting, as a click would.
 	''' </summary>
-	Private Sub FRM_FK03_JYU_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+	Private Sub FRM_FK03_MIT_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 		Select Case e.KeyCode
 			Case Keys.F1
 				If btnSearch.Enabled Then
@@ -71,7 +71,7 @@ Partial Public Class FRM_FK03_MIT
 	''' instance and its grid survive for the caller. Other close reasons, such as Windows shutdown,
 	''' close the form for real.
 	''' </summary>
-	Private Sub FRM_FK03_JYU_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+	Private Sub FRM_FK03_MIT_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
 		Select Case e.CloseReason
 			Case CloseReason.None, CloseReason.UserClosing, CloseReason.ApplicationExitCall
 				If Not FK03Mit.m_SansyoInfo.LetFormClose Then
@@ -103,7 +103,7 @@ Partial Public Class FRM_FK03_MIT
 	''' Layout is saved only when an ini section name was set. Any failure here is swallowed so
 	''' disposal always completes.
 	''' </summary>
-	Private Sub FRM_FK03_JYU_Disposed(sender As Object, e As System.EventArgs) Handles Me.Disposed
+	Private Sub FRM_FK03_MIT_Disposed(sender As Object, e As System.EventArgs) Handles Me.Disposed
 		Try
 			If m_ds IsNot Nothing Then
 				m_ds.Dispose()

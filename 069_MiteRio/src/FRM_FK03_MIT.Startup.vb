@@ -242,7 +242,7 @@ EXITPOINT:
 
 #Region "Private Methods"
 
-    Private Sub FRM_FK03_JYU_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FRM_FK03_MIT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Dim strErrMsg As String = ""
 
@@ -327,7 +327,7 @@ EXITPOINT:
 
     End Sub
 
-    Private Sub FRM_FK03_JYU_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
+    Private Sub FRM_FK03_MIT_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.EnabledChanged
 
         ' While the form is disabled it shows the wait cursor and the progress animation. Enabling
         ' it ends both.
