@@ -357,7 +357,7 @@ Partial Public Class LotTraceForm
                     .Cells(rowNo, 9, rowNo, 9).StyleName = C_STYLENAME_TEXT_CENTER
                     .Cells(rowNo, 6, rowNo, 6).StyleName = C_STYLENAME_TEXT_RIGHT
 
-                    .Cells(rowNo, 1).Value = m_dt.Rows(i)("DATA_NO")
+                    .Cells(rowNo, 0).Value = m_dt.Rows(i)("DATA_NO")
                     .Cells(rowNo, 1).Value = m_dt.Rows(i)("DEN_YMD")
                     .Cells(rowNo, 2).Value = m_dt.Rows(i)("TOKSK_CD")
                     .Cells(rowNo, 3).Value = m_dt.Rows(i)("TOKSK_RM")
@@ -400,8 +400,9 @@ Partial Public Class LotTraceForm
 
     ''' <summary>
     ''' Column 9 on an A11 or A10 row drills into linked lots and adds tabs. Any other cell opens
-    ''' the entry program that matches DEN_BNR_CD in column 1, after the permission,
-    ''' duplicate-launch and launch-control checks. Column 5 first shows the lot detail dialog.
+    ''' the entry program that matches DEN_BNR_CD in column 1 (sales on FE sheets), after the
+    ''' permission, duplicate-launch and launch-control checks. Column 5 first shows the lot
+    ''' detail dialog.
     ''' </summary>
     Private Sub spdMain_CellDoubleClick(sender As Object, e As FarPoint.Win.Spread.CellClickEventArgs) Handles spdMain.CellDoubleClick
         ' セル ダブルクリック時
@@ -510,9 +511,10 @@ Partial Public Class LotTraceForm
             End If
 
             '伝票区分により起動するプログラムを変える
-            Select Case spdMain.ActiveSheet.Cells(e.Row, 1).Text
+            Select Case If(m_Joken.Tuiseki = enmTuiseki.Trace_FE, "5", spdMain.ActiveSheet.Cells(e.Row, 1).Text)
                 ' DEN_BNR_CD "1" is purchase, "5" is sales and "7" is stock movement; any other
-                ' value, even empty, is treated as production.
+                ' value, even empty, is treated as production. FE rows, whose column 1 is the sale
+                ' date, are all sales.
                 Case "1" '仕入
                     If Not (FK01.FK01_Kengen_CanEdit(m_nKyokaKbn_Sir) Or FK01.FK01_Kengen_CanSyokai(m_nKyokaKbn_Sir)) Then
                         Exit Sub

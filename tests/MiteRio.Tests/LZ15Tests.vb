@@ -18,6 +18,8 @@ Public Class LZ15Tests
 
     Protected Overrides Sub Cleanup()
         For Each sql As String In New String() {"DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'ZT15L'",
+                                                "DELETE FROM D12_URI_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 991553",
+                                                "DELETE FROM D11_URI_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 991553",
                                                 "DELETE FROM D32_SIR_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 991551",
                                                 "DELETE FROM D31_SIR_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 991551",
                                                 "DELETE FROM M52_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'ZT15L'",
@@ -65,6 +67,28 @@ Public Class LZ15Tests
             'ロットごと（列 5～15：LOTNo・連番・入出庫日・伝票・伝票No・行No・伝区・倉庫・入出庫先・数量・重量）
             Dim rows As String() = Enumerable.Range(0, sh.RowCount).Select(Function(r) String.Join("|", Enumerable.Range(5, 11).Select(Function(c) sh.Cells(r, c).Text.Trim))).ToArray
             Assert.Equal({"ZTLA|991551|2098/12/05|仕入|991551|1|仕入110|本社倉庫|Ｚ仕入先|4|0", "ZTLB|991552|2098/12/05|仕入|991551|2|仕入110|本社倉庫|Ｚ仕入先|6|0"}, rows)
+        End Using
+    End Sub
+
+    ''' <summary>最終売上先への追跡（FE）は、売上ごとの DATA_NO を列 0 に置くこと（行のダブルクリックで売上入力を開くキー）。</summary>
+    <Fact>
+    Public Sub TraceToEnd_PutsEachSaleDataNoInColumn0()
+        For Each sql As String In New String() {
+                "INSERT INTO D11_URI_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, TOKSK_CD) VALUES ('0001', 991553, 991553, '20981210', 'ZT15T')",
+                "INSERT INTO D12_URI_BD (KAISYA_CD, DATA_NO, MEI_SEQ, LINE_NO, HIN_CD, HIN_NM1, LOT_NO, LOT_RENBAN, SUR, TANKA, KIN, TANKA_FL) VALUES ('0001', 991553, 1, 1, 'ZT15L', 'Ｚロット品', 'ZTLA', 991551, 2, 300, 600, 'P')",
+                "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DEN_YMD, INOUT_YMD, DENKU_CD, LOT_NO, LOT_RENBAN, SUR, JUR, ZEIOFF)" &
+                " VALUES ('0001', '0001', 'ZT15L', '5', 991553, 1, '20981210', '20981210', '510', 'ZTLA', 991551, -2, 0, 600)"}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(sql, 0)))
+        Next
+        Using f As New LotTraceForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of RadioButton)(f, "radTrace_FE").Checked = True
+            Ctl(Of Control)(f, "txtLotNo").Text = "ZTLA"
+            Ctl(Of Control)(f, "lblFukumu").Text = "991551"
+            Dim texts = WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(t) Application.DoEvents())
+            Assert.Empty(texts)
+            Assert.Equal("991553", Ctl(Of FpSpread)(f, "spdMain").ActiveSheet.Cells(0, 0).Text)
         End Using
     End Sub
 End Class
