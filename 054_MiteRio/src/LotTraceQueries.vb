@@ -1089,7 +1089,7 @@ Module LotTraceQueries
             strSQLE.AppendLine(" R31.KAISYA_CD ='" & gstrKaiCd & "' ")
             strSQLE.AppendLine(" ORDER BY ")
             ' Newest intake first.
-            strSQLE.AppendLine(" LOT_IN_YMD DESC  ")
+            strSQLE.AppendLine(" R33.LOT_IN_YMD DESC  ")
 
             ds = New DataSet
 

@@ -18,6 +18,7 @@ Public Class LZ15Tests
 
     Protected Overrides Sub Cleanup()
         For Each sql As String In New String() {"DELETE FROM R31_SOUKO_HIN WHERE KAISYA_CD = '0001' AND HIN_CD = 'ZT15L'",
+                                                "DELETE FROM R33_LOT WHERE KAISYA_CD = '0001' AND LOT_RENBAN = 991551",
                                                 "DELETE FROM D12_URI_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 991553",
                                                 "DELETE FROM D11_URI_HD WHERE KAISYA_CD = '0001' AND DATA_NO = 991553",
                                                 "DELETE FROM D32_SIR_BD WHERE KAISYA_CD = '0001' AND DATA_NO = 991551",
@@ -89,6 +90,28 @@ Public Class LZ15Tests
             Dim texts = WithMessages(f, Sub() Invoke(f, "btnSearch_Click", Nothing, EventArgs.Empty), Sub(t) Application.DoEvents())
             Assert.Empty(texts)
             Assert.Equal("991553", Ctl(Of FpSpread)(f, "spdMain").ActiveSheet.Cells(0, 0).Text)
+        End Using
+    End Sub
+
+    ''' <summary>最終売上先への追跡（FE）は、入れたロットNo のロット連番を入庫の記録（R33_LOT）から引いて lblFukumu に置くこと。</summary>
+    <Fact>
+    Public Sub TraceToEnd_LooksUpTheLotSerialOfTheLotNo()
+        For Each sql As String In New String() {
+                "INSERT INTO D31_SIR_HD (KAISYA_CD, DATA_NO, DEN_NO, DEN_YMD, SIRSK_CD, KEIJO_FL) VALUES ('0001', 991551, 991551, '20981205', 'ZT15S', 1)",
+                "INSERT INTO R31_SOUKO_HIN (KAISYA_CD, SOUKO_CD, HIN_CD, DEN_BNR_CD, DATA_NO, MEI_SEQ, DEN_YMD, INOUT_YMD, DENKU_CD, LOT_NO, LOT_RENBAN, SUR, JUR, ZEIOFF)" &
+                " VALUES ('0001', '0001', 'ZT15L', '1', 991551, 1, '20981205', '20981205', '110', 'ZTLA', 991551, 4, 0, 1200)",
+                "INSERT INTO R33_LOT (KAISYA_CD, LOT_RENBAN, DEN_BNR_CD, DATA_NO, MEI_SEQ, LOT_NO, LOT_IN_YMD) VALUES ('0001', 991551, '1', 991551, 1, 'ZTLA', '20981205')"}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(sql, 0)))
+        Next
+        Using f As New LotTraceForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of RadioButton)(f, "radTrace_FE").Checked = True
+            Dim txt = Ctl(Of TextBox)(f, "txtLotNo")
+            txt.Text = "ZTLA" : txt.Modified = True
+            Dim texts = WithMessages(f, Sub() Invoke(f, "txtLotNo_Validated", Nothing, EventArgs.Empty), Sub(t) Application.DoEvents())
+            Assert.Empty(texts)
+            Assert.Equal("991551", Ctl(Of Control)(f, "lblFukumu").Text)
         End Using
     End Sub
 End Class
