@@ -128,7 +128,8 @@ Partial Public Class FRM_D31_001
                         DatRow.Fld_4 = Com06.ToYMDFormat(DatRow.Fld_4, Com06.FORMAT_DATE_TYPE.SLASH_YMD)
                     End If
                     DatRow.Fld_5 = PI_DataLst(I).TOKSK_NM1
-                    DatRow.Fld_6 = PI_DataLst(I).TAN_RM
+                    DatRow.Fld_6 = PI_DataLst(I).NOUNYU_NM1
+                    DatRow.Fld_7 = PI_DataLst(I).TAN_RM
                     .Add(DatRow)
 
                 Next

@@ -314,4 +314,18 @@ Public Class D31Tests
         End Try
     End Sub
 
+    ''' <summary>同じ受注No の受注が複数あれば出る選択の一覧は、納入先名１の列に納入先名、担当者略名の列に担当者略名を出す</summary>
+    <Fact>
+    Public Sub JyuNoChooser_ShowsDeliveryNameAndStaffInTheirColumns()
+        Dim jyu As New CLS_D06_Jyu.gtypJyuHd
+        jyu.Initialize()
+        jyu.NOUNYU_NM1 = "Ｚ納入先"
+        jyu.TAN_RM = "Ｚ担当"
+        Using f As New FRM_D31_001()
+            f.Show()
+            WithMessages(f, Sub() Invoke(f, "ShowSansyoForJyuNo", New List(Of CLS_D06_Jyu.gtypJyuHd) From {jyu}, 0), Sub(texts) Application.DoEvents())
+        End Using
+        Assert.Equal({"Ｚ納入先", "Ｚ担当"}, {FK05.m_SansyoInfo.DataLst(0).Fld_6, FK05.m_SansyoInfo.DataLst(0).Fld_7})
+    End Sub
+
 End Class
