@@ -427,15 +427,13 @@ Partial Module ImportDataMapper
             ' 配布単価(税抜き)
             wTanka = 0
             wJurTanka = 0
-            ' These use the row's own KIN, not PO_BdStruct.KIN. On the foreign-currency path they
-            ' can differ from the converted yen amount.
             If PO_BdStruct.SUR <> 0 Then
-                wTanka = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.SUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
+                wTanka = Com07.COM07_RoundDecimal(PO_BdStruct.KIN / PO_BdStruct.SUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
             Else
                 wTanka = 0
             End If
             If PO_BdStruct.JUR <> 0 Then
-                wJurTanka = Com07.COM07_RoundDecimal(CDec(PO_ImpData("KIN")) / PO_BdStruct.JUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
+                wJurTanka = Com07.COM07_RoundDecimal(PO_BdStruct.KIN / PO_BdStruct.JUR, FK01.gKetaTANKA_SYOSU_DISP, Com07.Com07_RoundKbn.UpDown, False)
             Else
                 wJurTanka = 0
             End If

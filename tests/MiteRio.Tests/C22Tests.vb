@@ -33,6 +33,17 @@ Public Class C22Tests
         For Each tbl As String In New String() {"R11_URINYUKN", "R12_SEIQ"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT22%'", 0, New SqlParameter("@kai", C_KAI))
         Next
+        Const C_SIR As String = "(SELECT DATA_NO FROM D31_SIR_HD WHERE KAISYA_CD = @kai AND SIRSK_CD LIKE 'ZT22%')"
+        For Each tbl As String In New String() {"R21_SIRSHA", "R22_SIHA", "R24_SIRSHAMAE", "R31_SOUKO_HIN"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DEN_BNR_CD = '1' AND DATA_NO IN " & C_SIR, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each tbl As String In New String() {"R23_KESAI_YOTEI", "DR32_SIR_BD_LOG", "DR31_SIR_HD_LOG", "D32_SIR_BD", "D31_SIR_HD"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_SIR, 0, New SqlParameter("@kai", C_KAI))
+        Next
+        For Each s As String In New String() {"M42_SIRSK WHERE SIRSK_CD = 'ZT22S'", "M65_TUKA WHERE TUKA_CD = 'Z22'", "M66_RATE WHERE TUKA_CD = 'Z22'",
+                                              "C15_UNYO WHERE PG_ID = 'C22' AND UNYO_KEY = 'Koumoku_Purchase'"}
+            FK01.gcnnMain.RunSql("DELETE FROM " & s & " AND KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI))
+        Next
         FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD LIKE 'ZT22%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'ZT22%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
@@ -87,6 +98,39 @@ Public Class C22Tests
         Assert.Equal(New Decimal() {1000D, 1000D}, New Decimal() {CDec(rows(0)("TANKA")), CDec(rows(1)("TANKA"))})
         Assert.Equal(New Decimal() {500D, 200D}, New Decimal() {CDec(rows(0)("ZEI")), CDec(rows(1)("ZEI"))})
         Assert.True(System.IO.File.Exists(Path.Combine(m_dir, "uri_bak.txt")))
+    End Sub
+
+    ''' <summary>
+    ''' 外貨（通貨 Z22、今月のレート 150）の仕入先 ZT22S の仕入を、外貨金額 100・数量 4・重量 8 で取り込む（項目は仕入日・仕入先・
+    ''' 商品・倉庫・数量・重量・外貨金額、円の金額の列なし）：円の金額 15,000、重量単価（税抜）はその円の金額から 15,000 / 8 = 1,875
+    ''' </summary>
+    <Fact>
+    Public Sub Import_SirFileInForeignCurrency_JurTankaFromYenAmount()
+        AddMasters()
+        For Each s As String In New String() {
+            "INSERT INTO M65_TUKA (KAISYA_CD, TUKA_CD, KIN_KETA, TANKA_KETA, TUKA_NM, CNTER, TRK_YMD, MNT_YMD) VALUES (@kai, 'Z22', 2, 2, 'Z22', 0, GETDATE(), GETDATE())",
+            "INSERT INTO M66_RATE (KAISYA_CD, TUKA_CD, YM, RATE, CNTER) VALUES (@kai, 'Z22', @ym, 150, 0)",
+            "INSERT INTO M42_SIRSK (KAISYA_CD, SIRSK_CD, SIHSK_CD, SIRSK_NM1, SIRSK_RM, SIYO_KBN, SIME_YMD1, OYA_FL, GENKAKE_FL, TAX_PROC_FL, TUKA_CD, GAIKOKU_FL," &
+            " SIRSK_SYUBETU, SHA_FL, FB_TESURYO, TRK_YMD, MNT_YMD) VALUES (@kai, 'ZT22S', 'ZT22S', 'ZT22S', 'ZT22S', 1, 99, 1, 1, 0, 'Z22', 1, '0', '0', '0', GETDATE(), GETDATE())",
+            "INSERT INTO C15_UNYO (KAISYA_CD, PG_ID, TAN_CD, UNYO_KEY, UNYO_VAL, CNTER) VALUES (@kai, 'C22', '', 'Koumoku_Purchase', 'DEN_YMD,SIRSK_CD,HIN_CD,SOUKO_CD,SUR,JUR,GAI_KIN', 0)"}
+            Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(s, 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@ym", Today.ToString("yyyyMM")))))
+        Next
+        Dim file As String = Path.Combine(m_dir, "sir.csv")
+        System.IO.File.WriteAllText(file, Today.ToString("yyyyMMdd") & ",ZT22S," & C_HIN & ",0001,4,8,100" & vbCrLf, Encoding.GetEncoding(932))
+        Using f As New FRM_C22_001()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_ColorRadio)(f, "radImp_Sir").Checked = True
+            Ctl(Of Ctl_ColorCheck)(f, "chkKoumokuId").Checked = False
+            Ctl(Of Ctl_ColorRadio)(f, "radKugiri_Comma").Checked = True
+            Ctl(Of Ctl_ColorRadio)(f, "radMoji_ShiftJIS").Checked = True
+            Ctl(Of Ctl_GcColorText)(f, "txtFilePath").Text = file
+            Assert.Contains("1件中1件を取込みました。", WithMessages(f, Sub() Invoke(f, "btnImport_Click", f, EventArgs.Empty), Sub(t) Application.DoEvents()))
+        End Using
+        Dim ds As New DataSet
+        FK01.gcnnMain.ExecuteAdapter("SELECT B.KIN, B.JUR_TANKA_ZEIOFF FROM D32_SIR_BD B INNER JOIN D31_SIR_HD H ON H.KAISYA_CD = B.KAISYA_CD AND H.DATA_NO = B.DATA_NO" &
+                                     " WHERE H.KAISYA_CD = @kai AND H.SIRSK_CD = 'ZT22S'", ds, "D32", New SqlParameter("@kai", C_KAI))
+        Assert.Equal(New Decimal() {15000D, 1875D}, New Decimal() {CDec(ds.Tables("D32").Rows(0)("KIN")), CDec(ds.Tables("D32").Rows(0)("JUR_TANKA_ZEIOFF"))})
     End Sub
 
     ''' <summary>売上を2伝票（今日と前日の売上日）取り込む。取り込んだ伝票の伝票No（売上日順）を返す</summary>
