@@ -664,6 +664,16 @@ Public Module FK01
         End Try
     End Function
 
+    ''' <summary>保守用パスワード（運用情報 Menu の HOSYU_PASSWORD、全社共通＝会社コード空白）と照合する。大文字小文字は区別しない。
+    ''' 設定が無い・空・読めないときは一致しない</summary>
+    Public Function FK01_ChkHosyuPassword(ByVal PI_Pass As String) As Boolean
+        Dim ds As New DataSet
+        If DbFill("SELECT UNYO_VAL FROM C15_UNYO WHERE KAISYA_CD = @p0 AND PG_ID = @p1 AND TAN_CD = @p2 AND UNYO_KEY = @p3",
+                  ds, "", "Menu", "", "HOSYU_PASSWORD") <> Com01Def.Com01Err.Ok Then Return False
+        Dim strVal As String = NzStr(ds.Tables(0).Rows(0)("UNYO_VAL"))
+        Return strVal <> "" AndAlso UCase(If(PI_Pass, "")) = UCase(strVal)
+    End Function
+
     ''' <summary>運用情報を読む（PI_Key が空ならそのプログラム・担当者の全件）</summary>
     Public Sub FK01_GetUnyoInfo(ByVal PI_PgId As String, ByVal PI_TanCd As String, ByVal PI_Key As String,
                                 ByRef PO_List As List(Of gtypUnyoInfo), ByRef PO_ErrMsg As String,

@@ -151,7 +151,7 @@ Public Class frmDelKaisyaData
                 blnFormClose = False
                 Exit Try
             Else
-                If txtPassword.Text.ToUpper <> "@MAGIC@".ToUpper Then
+                If Not FK01_ChkHosyuPassword(txtPassword.Text) Then
                     strMsg = "パスワードが違います。" & vbCrLf & "もう一度入力しますか？"
                     If MessageBox.Show(strMsg, "メインメニュー", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = System.Windows.Forms.DialogResult.Yes Then
                         ActiveControl = txtPassword

@@ -35,6 +35,8 @@ Public Class MenuTests
             .RunSql("DELETE FROM C14_ACTIVE_PG WHERE TANID = @tan", 0, New SqlParameter("@tan", C_TAN))
             .RunSql("DELETE FROM C16_OPERATION_LOG WHERE TANID = @tan", 0, New SqlParameter("@tan", C_TAN))
             .RunSql("DELETE FROM C13_KINSI_PG WHERE PG_ID LIKE 'ZT%'")
+            .RunSql("DELETE FROM M02_KAISYA WHERE KAISYA_CD = '0063'")
+            .RunSql("UPDATE C15_UNYO SET UNYO_VAL = '@MAGIC@' WHERE KAISYA_CD = '' AND PG_ID = 'Menu' AND UNYO_KEY = 'HOSYU_PASSWORD'")
         End With
     End Sub
 
@@ -135,6 +137,37 @@ Public Class MenuTests
         Dim ini As String = File.ReadAllText(FK01.gstrMyIniFullPath)
         Assert.Contains("CODE=0001", ini)
         Assert.Contains("TANTO=" & C_TAN, ini)
+    End Sub
+
+    ''' <summary>保守用パスワード（運用情報）をテストの値にする（基本データの値は Cleanup で戻す）</summary>
+    Private Shared Sub SetHosyuPassword()
+        FK01.gcnnMain.RunSql("UPDATE C15_UNYO SET UNYO_VAL = @pass WHERE KAISYA_CD = '' AND PG_ID = 'Menu' AND UNYO_KEY = 'HOSYU_PASSWORD'", 0, New SqlParameter("@pass", C_PASS))
+    End Sub
+
+    ''' <summary>PI_Action の間に出たメッセージの文を集め、どれにも「いいえ」で答える</summary>
+    Private Shared Function AnswerNo(ByVal PI_Main As Form, ByVal PI_Action As Action) As String
+        Dim texts As New List(Of String)
+        WithDialogs(PI_Main, PI_Action, Function(dlg)
+                                            For Each fi As FieldInfo In dlg.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+                                                If fi.FieldType Is GetType(String) Then texts.Add(CStr(fi.GetValue(dlg)))
+                                            Next
+                                            dlg.BeginInvoke(New Action(Sub() dlg.DialogResult = DialogResult.No))
+                                            Return True
+                                        End Function)
+        Return String.Join(vbLf, texts)
+    End Function
+
+    <Fact>
+    Public Sub DelKaisya_TakesTheStoredMaintenancePasswordOnly()
+        FK01.gcnnMain.RunSql("INSERT INTO M02_KAISYA (KAISYA_CD, KAISYA_NM, KAISYA_RM, KAISYA_KM, POST_NO, ADR1, ADR2, TELNO, FAXNO, MAIL, URL, KOZA_CD, TAXINVOICE_NO, CNTER) " &
+                             "SELECT '0063', @tan, @tan, KAISYA_KM, POST_NO, ADR1, ADR2, TELNO, FAXNO, MAIL, URL, KOZA_CD, TAXINVOICE_NO, 0 FROM M02_KAISYA WHERE KAISYA_CD = '0001'", 0, New SqlParameter("@tan", C_TAN))
+        SetHosyuPassword()
+        Using f As New frmDelKaisyaData
+            f.Show()
+            Ctl(Of Control)(f, "cboDelKaisya").Text = "0063:" & C_TAN
+            Ctl(Of Control)(f, "txtPassword").Text = "@MAGIC@"
+            Assert.Contains("パスワードが違います", AnswerNo(f, Sub() Ctl(Of Button)(f, "btnOK").PerformClick()))
+        End Using
     End Sub
 
     ''' <summary>PI_Action（ボタン）を実行する間、開いたダイアログを PI_Answer に渡す（メッセージループから呼ぶ）</summary>
