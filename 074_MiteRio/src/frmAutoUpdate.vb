@@ -106,7 +106,7 @@ Public Class frmAutoUpdate
                 Exit Sub
             End If
             ' The comparison ignores case.
-            If txtPassword.Text.ToUpper = "@MAGIC@".ToUpper Then
+            If FK01_ChkHosyuPassword(txtPassword.Text) Then
             Else
 
                 If MessageBox.Show("パスワードが違います。もう一度入力しますか？", "メインメニュー",

@@ -170,6 +170,16 @@ Public Class MenuTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AutoUpdate_TakesTheStoredMaintenancePasswordOnly()
+        SetHosyuPassword()
+        Using f As New frmAutoUpdate
+            f.Show()
+            Ctl(Of Control)(f, "txtPassword").Text = "@MAGIC@"
+            Assert.Contains("パスワードが違います", AnswerNo(f, Sub() Ctl(Of Button)(f, "btnOK").PerformClick()))
+        End Using
+    End Sub
+
     ''' <summary>PI_Action（ボタン）を実行する間、開いたダイアログを PI_Answer に渡す（メッセージループから呼ぶ）</summary>
     Private Shared Sub WithDialogs(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Answer As Func(Of Form, Boolean))
         Dim handled As New HashSet(Of Form)
