@@ -466,7 +466,7 @@ Public Class frmTanmatuState
                 Exit Try
             End If
 
-            If UCase(Trim(txtKobetuPassword.Text)) <> "@MAGIC@" Then   '暫定パスワード
+            If Not FK01_ChkHosyuPassword(Trim(txtKobetuPassword.Text)) Then   '保守用パスワード
                 ActiveControl = txtKobetuPassword
                 strMsg = "パスワードが違います"
                 Exit Try

@@ -180,6 +180,22 @@ Public Class MenuTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub KobetuClear_TakesTheStoredMaintenancePasswordOnly()
+        FK01.gcnnMain.RunSql("INSERT INTO C14_ACTIVE_PG (HWND, PG_ID, TANID, KAISYA_CD) VALUES (0, 'ZTA', @tan, '0001')", 0, New SqlParameter("@tan", C_TAN))
+        SetHosyuPassword()
+        Using f As New frmTanmatuState
+            f.Show()
+            Ctl(Of Control)(f, "txtTanmatuID").Text = C_TAN
+            Ctl(Of Control)(f, "txtPgId").Text = "ZTA"
+            For Each pass As String In {"@MAGIC@", C_PASS}
+                Ctl(Of Control)(f, "txtKobetuPassword").Text = pass
+                AnswerNo(f, Sub() Invoke(f, "btnKobetuStart_Click", Nothing, EventArgs.Empty))
+                Assert.Equal(If(pass = C_PASS, 0, 1), CInt(Scalar("SELECT COUNT(*) FROM C14_ACTIVE_PG WHERE TANID = @tan")))
+            Next
+        End Using
+    End Sub
+
     ''' <summary>PI_Action（ボタン）を実行する間、開いたダイアログを PI_Answer に渡す（メッセージループから呼ぶ）</summary>
     Private Shared Sub WithDialogs(ByVal PI_Main As Form, ByVal PI_Action As Action, ByVal PI_Answer As Func(Of Form, Boolean))
         Dim handled As New HashSet(Of Form)
