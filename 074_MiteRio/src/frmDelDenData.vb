@@ -88,9 +88,9 @@ Public Class frmDelDenData
             '------------------
             ' パスワードチェック
             '------------------
-            '依頼によりマジックナンバーで対応 NO.5
+            '保守用パスワード（運用情報）と照合
             '大文字小文字関係なく
-            If txtPassword.Text.ToUpper <> "@MAGIC@".ToUpper Then
+            If Not FK01_ChkHosyuPassword(txtPassword.Text) Then
                 MessageBox.Show("パスワードが間違っています", "メインメニュー", MessageBoxButtons.OK, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1)
                 Me.ActiveControl = txtPassword
                 Exit Sub
