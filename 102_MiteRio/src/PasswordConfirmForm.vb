@@ -5,7 +5,7 @@ Public Class PasswordConfirmForm
         Try
             ' Input is trimmed and upper-cased first, so letter case and surrounding spaces are
             ' ignored.
-            If UCase(Trim(txtPassword.Text)) <> "@MAGIC@" Then
+            If Not FK01_ChkHosyuPassword(Trim(txtPassword.Text)) Then
                 Me.ActiveControl = txtPassword
                 strMsg = "パスワードが違います"
                 ' DialogResult stays unset, so the dialog stays open; Finally still shows the
