@@ -1266,7 +1266,7 @@ Partial Public Class FRM_D81_001
                 .Old_SIRSK_CD = m_ShaOld.SIRSK_CD
                 .Old_SIRSK_NM1 = m_ShaOld.SIRSK_NM1
                 .Old_SIRSK_NM2 = m_ShaOld.SIRSK_NM2
-                .Old_SIHSK_CD = m_Sirsk.SIHSK_CD
+                .Old_SIHSK_CD = m_ShaOld.SIHSK_CD
                 .New_SIRSK_CD = m_Sirsk.CD.Trim
                 .New_SIRSK_NM1 = m_Sirsk.NM1.Trim
                 .New_SIRSK_NM2 = m_Sirsk.NM2.Trim

@@ -93,6 +93,28 @@ Public Class D81Tests
         Assert.Equal(0, CInt(rui.Tables("RUI").Rows(0)("R24")))
     End Sub
 
+    ''' <summary>複写（F10）は複写元の支払先コードを表示中の伝票から取る（仕入先マスタの支払先ではない）</summary>
+    <Fact>
+    Public Sub F10_Copy_TakesOldPayeeFromTheShownSlip()
+        AddSupplier()
+        Using f As New FRM_D81_001()
+            f.Show()
+            Application.DoEvents()
+            Dim sir As TextBox = Ctl(Of TextBox)(f, "txtSirskCd")
+            sir.Text = C_SIR
+            sir.Modified = True
+            Invoke(f, "txtSirskCd_KeyDown", sir, New KeyEventArgs(Keys.Enter))
+            '表示中の伝票の支払先（マスタの支払先 ZT81A と違う）
+            Dim fi As Reflection.FieldInfo = GetType(FRM_D81_001).GetField("m_ShaOld", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim old As ValueType = CType(fi.GetValue(f), ValueType)   '箱のまま書き換える
+            old.GetType().GetField("SIHSK_CD").SetValue(old, "ZT81P")
+            fi.SetValue(f, old)
+            WithMessages(f, Sub() Invoke(f, "SubF10Syori"), Sub(texts) Application.DoEvents())
+        End Using
+        Dim cs As Object = GetType(FRM_D81_001).Assembly.GetType("MiteRio.MDL_Main").GetField("g_CopySetting").GetValue(Nothing)
+        Assert.Equal("ZT81P", cs.GetType().GetField("Old_SIHSK_CD").GetValue(cs))
+    End Sub
+
     ''' <summary>
     ''' 支払先コードのダブルクリックで M42 を待たずに開いたあと：待ち（Sleep して C14_ACTIVE_PG を読む）が
     ''' M42 の登録を見つけ、メッセージなしで画面が使えるようになる
