@@ -391,7 +391,7 @@ Module PaymentDetailModule
 				Next
 				sb.AppendLine(", H.DATA_NO ASC, B.LINE_NO ASC ")
 				'============================================================
-				intRtn = gcnnMain.ExecuteAdapter(sb.ToString, PO_ds, "")
+				intRtn = gcnnMain.ExecuteAdapter(sb.ToString, PO_ds, "", m_JokenPrms.ToArray)
 				If intRtn < 0 Then
 					PO_ErrMsg = "支払データの読み込みに失敗しました"
 					Exit Function
@@ -475,29 +475,38 @@ Module PaymentDetailModule
 	End Sub
 
 
+	'MakeJokenSQL が詰めた抽出条件の値（呼び出し側が SQL と一緒に渡す）
+	Private m_JokenPrms As New List(Of SqlClient.SqlParameter)
+
+	Private Function JokenPrm(ByVal PI_Val As Object) As String
+		m_JokenPrms.Add(New SqlClient.SqlParameter("@J" & m_JokenPrms.Count, PI_Val))
+		Return "@J" & (m_JokenPrms.Count - 1)
+	End Function
+
 	Public Function MakeJokenSQL() As String
 
 		Dim sb As New StringBuilder
+		m_JokenPrms.Clear()
 
 		With m_Joken
             sb.AppendLine("B.DENKU_CD <> '590' AND ")
 
             '*伝票日付
-            If .DenYmdFr <> "" Then sb.AppendLine("H.DEN_YMD >= '" & .DenYmdFr & "' AND ")
-            If .DenYmdTo <> "" Then sb.AppendLine("H.DEN_YMD <= '" & .DenYmdTo & "' AND ")
+            If .DenYmdFr <> "" Then sb.AppendLine("H.DEN_YMD >= " & JokenPrm(.DenYmdFr) & " AND ")
+            If .DenYmdTo <> "" Then sb.AppendLine("H.DEN_YMD <= " & JokenPrm(.DenYmdTo) & " AND ")
             '*伝票NO
-            If .DenNoFr <> "" Then sb.AppendLine("H.DEN_NO >= '" & .DenNoFr & "' AND ")
-            If .DenNoTo <> "" Then sb.AppendLine("H.DEN_NO <= '" & .DenNoTo & "' AND ")
+            If .DenNoFr <> "" Then sb.AppendLine("H.DEN_NO >= " & JokenPrm(.DenNoFr) & " AND ")
+            If .DenNoTo <> "" Then sb.AppendLine("H.DEN_NO <= " & JokenPrm(.DenNoTo) & " AND ")
             '* 締日
-            If .SimeYmd <> "" Then sb.AppendLine("H.SIME_YMD = '" & Com06_DDto99(.SimeYmd) & "' AND ")
+            If .SimeYmd <> "" Then sb.AppendLine("H.SIME_YMD = " & JokenPrm(Com06_DDto99(.SimeYmd)) & " AND ")
             '*事業所
-            If .JigyouCd <> "" Then sb.AppendLine("H.JIGYOU_CD = '" & .JigyouCd & "' AND ")
+            If .JigyouCd <> "" Then sb.AppendLine("H.JIGYOU_CD = " & JokenPrm(.JigyouCd) & " AND ")
             '*部課
-            If .BukaCd <> "" Then sb.AppendLine("H.BUKA_CD = '" & .BukaCd & "' AND ")
+            If .BukaCd <> "" Then sb.AppendLine("H.BUKA_CD = " & JokenPrm(.BukaCd) & " AND ")
             '*担当者
-            If .TanCd <> "" Then sb.AppendLine("H.TAN_CD = '" & .TanCd & "' AND ")
+            If .TanCd <> "" Then sb.AppendLine("H.TAN_CD = " & JokenPrm(.TanCd) & " AND ")
             '*支払先
-            If .SihskCd <> "" Then sb.AppendLine("H.SIHSK_CD = '" & .SihskCd & "' AND ")
+            If .SihskCd <> "" Then sb.AppendLine("H.SIHSK_CD = " & JokenPrm(.SihskCd) & " AND ")
             '* 取引
             If .Torihiki <> enmJokenTorihiki.All Then
                 sb.AppendLine("H.SHADEN_SYU_FL = " & CInt(.Torihiki) & " AND ")
@@ -509,38 +518,38 @@ Module PaymentDetailModule
             End If
 
 
-            If .TukaCd <> "" Then sb.AppendLine("H.TUKA_CD = '" & .TukaCd & "' AND ")
+            If .TukaCd <> "" Then sb.AppendLine("H.TUKA_CD = " & JokenPrm(.TukaCd) & " AND ")
 
-            If .InpmanCd <> "" Then sb.AppendLine("H.INPMAN = '" & .InpmanCd & "' AND ")
+            If .InpmanCd <> "" Then sb.AppendLine("H.INPMAN = " & JokenPrm(.InpmanCd) & " AND ")
 
-            If .ChgYmdFr <> "" Then sb.AppendLine("H.CHG_YMD >= '" & Com06_DayFmt(.ChgYmdFr) & " 00:00:00' AND ")
-            If .ChgYmdTo <> "" Then sb.AppendLine("H.CHG_YMD <= '" & Com06_DayFmt(.ChgYmdTo) & " 23:59:59' AND ")
+            If .ChgYmdFr <> "" Then sb.AppendLine("H.CHG_YMD >= " & JokenPrm(Com06_DayFmt(.ChgYmdFr) & " 00:00:00") & " AND ")
+            If .ChgYmdTo <> "" Then sb.AppendLine("H.CHG_YMD <= " & JokenPrm(Com06_DayFmt(.ChgYmdTo) & " 23:59:59") & " AND ")
             '*伝区
-            If .DenkuCd <> "" Then sb.AppendLine("B.DENKU_CD = '" & .DenkuCd & "' AND ")
+            If .DenkuCd <> "" Then sb.AppendLine("B.DENKU_CD = " & JokenPrm(.DenkuCd) & " AND ")
 
             '* 振込手数料取得
             If .GetFuriTe = False Then sb.AppendLine("B.DENKU_CD <> '311' AND ")
 
             '*口座
-            If .KozaCd <> "" Then sb.AppendLine("B.KOZA_CD = '" & .KozaCd & "' AND ")
+            If .KozaCd <> "" Then sb.AppendLine("B.KOZA_CD = " & JokenPrm(.KozaCd) & " AND ")
             '*手形番号
-            If .TegNoFr <> "" Then sb.AppendLine("B.TEG_NO >= '" & .TegNoFr & "' AND ")
-            If .TegNoTo <> "" Then sb.AppendLine("B.TEG_NO <= '" & .TegNoTo & "' AND ")
+            If .TegNoFr <> "" Then sb.AppendLine("B.TEG_NO >= " & JokenPrm(.TegNoFr) & " AND ")
+            If .TegNoTo <> "" Then sb.AppendLine("B.TEG_NO <= " & JokenPrm(.TegNoTo) & " AND ")
             '*手形期日
-            If .TegYmdFr <> "" Then sb.AppendLine("B.TEG_YMD >= '" & .TegYmdFr & "' AND ")
-            If .TegYmdTo <> "" Then sb.AppendLine("B.TEG_YMD <= '" & .TegYmdTo & "' AND ")
+            If .TegYmdFr <> "" Then sb.AppendLine("B.TEG_YMD >= " & JokenPrm(.TegYmdFr) & " AND ")
+            If .TegYmdTo <> "" Then sb.AppendLine("B.TEG_YMD <= " & JokenPrm(.TegYmdTo) & " AND ")
             '*支払額
-            If .KinFr <> "" Then sb.AppendLine("B.KIN >= " & .KinFr & " AND ")
-            If .KinTo <> "" Then sb.AppendLine("B.KIN <= " & .KinTo & " AND ")
+            If .KinFr <> "" Then sb.AppendLine("B.KIN >= " & JokenPrm(CDec(.KinFr)) & " AND ")
+            If .KinTo <> "" Then sb.AppendLine("B.KIN <= " & JokenPrm(CDec(.KinTo)) & " AND ")
             '*内未払額
-            If .MihaKinFr <> "" Then sb.AppendLine("B.MIHA_KIN >= " & .MihaKinFr & " AND ")
-            If .MihaKinTo <> "" Then sb.AppendLine("B.MIHA_KIN <= " & .MihaKinTo & " AND ")
+            If .MihaKinFr <> "" Then sb.AppendLine("B.MIHA_KIN >= " & JokenPrm(CDec(.MihaKinFr)) & " AND ")
+            If .MihaKinTo <> "" Then sb.AppendLine("B.MIHA_KIN <= " & JokenPrm(CDec(.MihaKinTo)) & " AND ")
             '*備考
             If .Bikou_Like <> "" Then sb.AppendLine(" LOWER(B.BIKOU) " & "LIKE " & "LOWER('%" & Com06_ForSql(.Bikou_Like, False) & "%') AND ")
             '* マーク
             If .Mark <> "" Then sb.AppendLine("B.CHECK_MK = " & .Mark & " AND ")
             '* 相殺得意先
-            If .TokskCd <> "" Then sb.AppendLine("B.TOKSK_CD = '" & .TokskCd & "' AND ")
+            If .TokskCd <> "" Then sb.AppendLine("B.TOKSK_CD = " & JokenPrm(.TokskCd) & " AND ")
             '* 仕入先区分１
             If .SirskKbn1 <> "" Then sb.AppendLine("SK.SIRSK_KBN1 = '" & Com06_ForSql(.SirskKbn1, False) & "' AND ")
             '* 仕入先区分２
@@ -552,29 +561,29 @@ Module PaymentDetailModule
             '* 仕入先区分５
             If .SirskKbn5 <> "" Then sb.AppendLine("SK.SIRSK_KBN5 = '" & Com06_ForSql(.SirskKbn5, False) & "' AND ")
             '* 仕入先分類１
-            If .SirskBnrCd1 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD1 = '" & .SirskBnrCd1 & "' AND ")
+            If .SirskBnrCd1 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD1 = " & JokenPrm(.SirskBnrCd1) & " AND ")
             '* 仕入先分類２
-            If .SirskBnrCd2 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD2 = '" & .SirskBnrCd2 & "' AND ")
+            If .SirskBnrCd2 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD2 = " & JokenPrm(.SirskBnrCd2) & " AND ")
             '* 仕入先分類３
-            If .SirskBnrCd3 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD3 = '" & .SirskBnrCd3 & "' AND ")
+            If .SirskBnrCd3 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD3 = " & JokenPrm(.SirskBnrCd3) & " AND ")
             '* 仕入先分類４
-            If .SirskBnrCd4 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD4 = '" & .SirskBnrCd4 & "' AND ")
+            If .SirskBnrCd4 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD4 = " & JokenPrm(.SirskBnrCd4) & " AND ")
             '* 仕入先分類５
-            If .SirskBnrCd5 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD5 = '" & .SirskBnrCd5 & "' AND ")
+            If .SirskBnrCd5 <> "" Then sb.AppendLine(" SK.SIRSK_BNR_CD5 = " & JokenPrm(.SirskBnrCd5) & " AND ")
             '* 仕入先締日
             If .SirskSime <> "" Then
                 If .SirskSime = "0" Or .SirskSime = "00" Then
                     sb.AppendLine("SK.SIME_YMD1 = '0' AND ")
                 Else
-                    sb.AppendLine("SK.SIME_YMD1 = '" & .SirskSime & "' AND ")
+                    sb.AppendLine("SK.SIME_YMD1 = " & JokenPrm(.SirskSime) & " AND ")
                 End If
             End If
             '* 仕入先事業所
-            If .SirJigyouCd <> "" Then sb.AppendLine("SK.JIGYOU_CD = '" & .SirJigyouCd & "' AND ")
+            If .SirJigyouCd <> "" Then sb.AppendLine("SK.JIGYOU_CD = " & JokenPrm(.SirJigyouCd) & " AND ")
             '* 仕入先部課
-            If .SirBukaCd <> "" Then sb.AppendLine("SirTN.BUKA_CD = '" & .SirBukaCd & "' AND ")
+            If .SirBukaCd <> "" Then sb.AppendLine("SirTN.BUKA_CD = " & JokenPrm(.SirBukaCd) & " AND ")
             '* 仕入先担当者
-            If .SirTanCd <> "" Then sb.AppendLine("SK.EIG_TNT_CD = '" & .SirTanCd & "' AND ")
+            If .SirTanCd <> "" Then sb.AppendLine("SK.EIG_TNT_CD = " & JokenPrm(.SirTanCd) & " AND ")
             '*国内/海外
             If .GaikokuFl_Uti = True And .GaikokuFl_Soto = True Then
                 '*両方ＹＥＳ
@@ -738,7 +747,7 @@ Module PaymentDetailModule
 				End If
 			End If
 
-			intRtn = gcnnMain.ExecuteAdapter(MakeGoukeiSQL, PO_ds, "")
+			intRtn = gcnnMain.ExecuteAdapter(MakeGoukeiSQL, PO_ds, "", m_JokenPrms.ToArray)
 			If intRtn < 0 Then
 				PO_ErrMsg = "支払データの読み込みに失敗しました"
 				Exit Function
@@ -2140,7 +2149,7 @@ Module PaymentDetailModule
             End If
 
 
-            intRtn = gcnnMain.ExecuteAdapter(sb.ToString, PO_ds, "")
+            intRtn = gcnnMain.ExecuteAdapter(sb.ToString, PO_ds, "", m_JokenPrms.ToArray)
             If intRtn < 0 Then
                 PO_ErrMsg = "支払データの読み込みに失敗しました"
                 Exit Function
