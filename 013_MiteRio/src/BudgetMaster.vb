@@ -198,7 +198,7 @@ Public Class BudgetMaster
                     PO_Struct.ParentRemark = ""
                 Case enmYsnType.Product
                     PO_Struct.Specification = .Item("KIKAKU")
-                    PO_Struct.BusinessCode = .Item("KIKAKU")
+                    PO_Struct.BusinessCode = m_Joken.yosanJigyouCd
                     PO_Struct.ParentCode = ""
                     PO_Struct.ParentRemark = ""
             End Select

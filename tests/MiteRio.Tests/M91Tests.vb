@@ -24,6 +24,8 @@ Public Class M91Tests
     Protected Overrides Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM M91_TOKSK_YOSAN WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZT91'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD = 'ZT91'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M95_HIN_YOSAN WHERE KAISYA_CD = @kai AND HIN_CD = 'ZT91'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD = 'ZT91'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -88,5 +90,23 @@ Public Class M91Tests
             Assert.Contains(Kakutei(f, "ZT99", "ZT91"), Function(m) m IsNot Nothing AndAlso m.EndsWith("の範囲指定が不正です"))
             Assert.Equal(0, Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet.RowCount)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub GetYsn_ProductBudget_CarriesTheBudgetsBusinessCode()
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_RM, HIN_NM2, SIYO_KBN) VALUES (@kai, 'ZT91', 'ZTHin', 'ZT spec', 1)", 0, New SqlParameter("@kai", C_KAI)))
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO M95_HIN_YOSAN (KAISYA_CD, HIN_CD, JIGYOU_CD, SETL_YMD, NEN_YSN, TRK_YMD, MNT_YMD) VALUES (@kai, 'ZT91', 'ZJ1', '20270399', 500, GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI)))
+        Dim ysn As New BudgetMaster(FK01.gcnnMain)
+        ysn.m_Joken.Taisyo = BudgetMaster.enmYsnType.Product
+        ysn.m_Joken.SetlYmd = "20270399"
+        ysn.m_Joken.CodeFrom = "ZT91"
+        ysn.m_Joken.CodeTo = "ZT91"
+        ysn.m_Joken.yosanJigyouCd = "ZJ1"
+        Dim lst As New List(Of BudgetMaster.BudgetRecord)
+        Assert.Equal(0, ysn.GetYsn(lst, ""))
+        Assert.Equal("ZJ1", lst.Single().BusinessCode)
     End Sub
 End Class
