@@ -23,7 +23,7 @@ Public Class M02Tests
     Protected Overrides Sub Cleanup()
         FK01.gcnnMain.RunSql("DELETE FROM M02_KAISYA WHERE KAISYA_CD = '8802'", 0)
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
-            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = '8802' AND TANID LIKE 'ZT%'", 0)
+            FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD IN ('8802', '8809') AND TANID LIKE 'ZT%'", 0)
         Next
     End Sub
 
@@ -65,6 +65,20 @@ Public Class M02Tests
     Public Sub F5_RefusesAnEmptyName()
         Assert.Contains("会社名を入力して下さい。", EditName(""))
         Assert.Equal("ZT Company", KaisyaNm())
+    End Sub
+
+    <Fact>
+    Public Sub UnregisteredCompany_OpensAddModeWithF5()
+        '会社 0001 の担当者 9999 の権限で、まだ会社マスタに無い会社 8809 を開く
+        FK01.gstrKaiCd = "0001"
+        GetType(FK01).GetMethod("FK01_LoadLoginInfo", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, New Object() {""})
+        FK01.gstrKaiCd = "8809"
+        Using f As New CompanyEditForm()
+            f.Show()
+            Application.DoEvents()
+            Assert.Equal("新規", Ctl(Of Label)(f, "lblMode").Text)
+            Assert.True(Ctl(Of Button)(f, "btnF5").Enabled)
+        End Using
     End Sub
 End Class
 
