@@ -118,10 +118,12 @@ Public Class FRM_LS11_002
             End If
 
             'プリンタ保存
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            If Me.cboPrinter.SelectedItem IsNot Nothing Then
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            End If
 
-            ' This is reached only after the conditions and the printer name are stored. An
-            ' exception from either leaves the dialog open.
+            ' This is reached only after the conditions and the printer name (when a printer is
+            ' selected) are stored. An exception from either leaves the dialog open.
             Me.DialogResult = DialogResult.OK
             Close()
 

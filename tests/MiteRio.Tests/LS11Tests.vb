@@ -144,4 +144,27 @@ Public Class LS11Tests
             Next
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Syosai_OkWithNoPrinterListed_ClosesWithOk()
+        Using d As New FRM_LS11_002()
+            d.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(d, "cboPrinter").Items.Clear()
+            Dim msgs As New List(Of String)
+            Using t As New Timer With {.Interval = 200}
+                AddHandler t.Tick,
+                    Sub()
+                        For Each frm As Form In Application.OpenForms.Cast(Of Form).Where(Function(x) x IsNot d AndAlso x.Visible).ToList()
+                            msgs.Add(frm.Text)
+                            frm.BeginInvoke(New Action(AddressOf frm.Close))
+                        Next
+                    End Sub
+                t.Start()
+                Ctl(Of Button)(d, "btnOk").PerformClick()
+            End Using
+            Assert.Empty(msgs)
+            Assert.Equal(DialogResult.OK, d.DialogResult)
+        End Using
+    End Sub
 End Class
