@@ -681,12 +681,16 @@ Partial Public Class SalesReferenceForm
                         Me.lblZeiSum.Visible = False
                     Else
                         ' This block runs after HideControls_On_GaikokuFl and takes precedence
-                        ' over the label visibility set there. Only the input and discount totals
-                        ' are made visible again; the profit and tax labels keep whatever
-                        ' visibility they already had.
+                        ' over the label visibility set there. The profit, input and discount
+                        ' totals are made visible again; the tax labels keep the visibility the
+                        ' footer gave them for the slip's tax class.
                         With m_SpdInfo.Fld(SheetFieldId.KIN)
                             Me.spd1_Main.ColumnHeader.Cells(.Dan, .Retu).Value = "売上金額"
                         End With
+                        Me.lblArariGak_Title.Visible = True
+                        Me.lblArariGak.Visible = True
+                        Me.lblArariRitu_Title.Visible = True
+                        Me.lblArariRitu.Visible = True
                         Me.lblInpKinSum_Title.Visible = True
                         Me.lblInpKinSum.Visible = True
                         Me.lblNebikiSum_Title.Visible = True

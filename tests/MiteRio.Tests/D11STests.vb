@@ -130,6 +130,28 @@ Public Class D11STests
     End Sub
 
     <Fact>
+    Public Sub F6_NormalSlipAfterATaxOnlySlip_ShowsTheProfitAgain()
+        '990112：消費税だけの伝票（伝票No 999999999）、990113：普通の伝票とその履歴
+        AddSlip("D11_URI_HD", "D12_URI_BD", 990112, "", "")
+        Sql("UPDATE D11_URI_HD SET DEN_NO = 999999999 WHERE KAISYA_CD = @kai AND DATA_NO = 990112")
+        AddSlip("DR11_URI_HD_LOG", "DR12_URI_BD_LOG", 990113, ", LOG_FL", ", 1", "2026-12-01 10:00:00", 2, False)
+        AddSlip("D11_URI_HD", "D12_URI_BD", 990113, "", "", "2026-12-01 10:00:00", 2, False)
+        Open(990112,
+            Sub(f)
+                Assert.False(Ctl(Of Label)(f, "lblArariGak").Visible)
+                Dim den As Control = Ctl(Of Control)(f, "txtDenNo")
+                WithMessages(f,
+                    Sub()
+                        Invoke(f, "SubF6Syori")
+                        den.Text = "990113"
+                        den.GetType().GetProperty("Modified").SetValue(den, True)
+                        Invoke(f, "txtDenNo_KeyDown", den, New KeyEventArgs(Keys.Enter))
+                    End Sub, Sub(t) Application.DoEvents())
+                Assert.True(Ctl(Of Label)(f, "lblArariGak").Visible)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FromTheMenu_DenNoEnter_ShowsTheHistory_FirstButtonShowsTheFirstVersion()
         '990113：12/1 に 1 明細で登録（11,000）、12/2 に 2 明細に修正（16,500）
         AddSlip("DR11_URI_HD_LOG", "DR12_URI_BD_LOG", 990113, ", LOG_FL", ", 1", "2026-12-01 10:00:00", 1)
