@@ -41,12 +41,10 @@ Partial Public Class OperationSettingsForm
 
     Private Sub spdMain_LeftChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.LeftChangeEventArgs) Handles spdMain.LeftChange, FpSpread1.LeftChange
 
-        If m_curEditor IsNot Nothing Then
-            ' Frozen columns do not move on horizontal scroll, so only a cell in the scrolling
-            ' area needs its editor moved.
-            If m_curCol >= spdMain.ActiveSheet.FrozenColumnCount Then
-                ResizeEditor()
-            End If
+        ' Frozen columns do not move on horizontal scroll, so only a cell in the scrolling area
+        ' needs its editor moved, hidden or built again.
+        If m_curCol >= spdMain.ActiveSheet.FrozenColumnCount Then
+            ResizeEditor()
         End If
 
     End Sub
@@ -57,12 +55,10 @@ Partial Public Class OperationSettingsForm
 
     Private Sub spdMain_TopChange(ByVal sender As Object, ByVal e As FarPoint.Win.Spread.TopChangeEventArgs) Handles spdMain.TopChange, FpSpread1.TopChange
 
-        If m_curEditor IsNot Nothing Then
-            ' Frozen rows do not move on vertical scroll, so only a cell in the scrolling area
-            ' needs its editor moved.
-            If m_curRow >= spdMain.ActiveSheet.FrozenRowCount Then
-                ResizeEditor()
-            End If
+        ' Frozen rows do not move on vertical scroll, so only a cell in the scrolling area needs
+        ' its editor moved, hidden or built again.
+        If m_curRow >= spdMain.ActiveSheet.FrozenRowCount Then
+            ResizeEditor()
         End If
 
     End Sub

@@ -128,6 +128,20 @@ Public Class C15Tests
         Assert.Equal(before, Rows(s_unyoSql))
     End Sub
 
+    ''' <summary>値のセルを縦にスクロールして隠し、また出すと、そのセルのエディタが出直す</summary>
+    <Fact>
+    Public Sub Scroll_CellBackIntoView_GetsItsEditorAgain()
+        Using f As OperationSettingsForm = Open()
+            Dim spd As FpSpread = Ctl(Of FpSpread)(f, "spdMain")
+            Invoke(f, "ShowEditor", RowOf(spd.ActiveSheet, "TAX_LAST_LINE_NO"), 3)
+            Dim bar As VScrollBar = spd.Controls.OfType(Of VScrollBar)().First()
+            bar.Value = 40
+            Assert.False(Ctl(Of Control)(f, "txtItiranNum").Visible)
+            bar.Value = bar.Minimum
+            Assert.True(Ctl(Of Control)(f, "txtItiranNum").Visible)
+        End Using
+    End Sub
+
     ''' <summary>FAQ のリンクは、共通 ini の [FAQ] URL にバージョン No とユーザー ID を付けた URL を xdg-open に渡す</summary>
     <Fact>
     Public Sub FaqLink_OpensTheUrlBuiltFromTheIniAndTheFields()
