@@ -1297,7 +1297,9 @@ Exit_Function:
             End If
 
             '前回使用したプリンタ
-            Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            If Me.cboPrinter.SelectedItem IsNot Nothing Then
+                Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            End If
 
             'FBテキストファイルの出力先フォルダ
             Com05_IniSet(gstrMyPgIniFullPath, Me.Name, "FbTxtDirNm", Me.OutputDirBox.Text)

@@ -37,4 +37,18 @@ Public Class F51Tests
             Assert.Empty(Directory.GetFiles(m_Dir))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Close_WithNoPrinterListed_KeepsTheOutputFolder()
+        Using f As New FbTransferForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(f, "cboPrinter").Items.Clear()
+            Ctl(Of Control)(f, "OutputDirBox").Text = m_Dir
+            Assert.Empty(WithMessages(f, Sub() f.Close(), Sub(t) Application.DoEvents()))
+        End Using
+        Dim dirNm As String = ""
+        Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, "FRM_F51_001", "FbTxtDirNm", dirNm)
+        Assert.Equal(m_Dir, dirNm)
+    End Sub
 End Class
