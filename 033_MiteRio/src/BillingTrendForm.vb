@@ -1628,7 +1628,9 @@ Exit_Function:
 
             ' Uses the section name with "002" replaced by "001". InitPrinter reads this key the
             ' same way, so both must keep the same replacement.
-            Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            If Me.cboPrinter.SelectedItem IsNot Nothing Then
+                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter.SelectedItem.Text)
+            End If
 
 
             intRet = 0

@@ -147,4 +147,12 @@ Public Class LU14Tests
         Assert.Contains("135,000", vals)
     End Sub
 
+    <Fact>
+    Public Sub Close_WithNoPrinterListed_ShowsNoError()
+        Dim n As Integer
+        Assert.Empty(Run(Sub(f)
+                             Ctl(Of Ctl_GcColorCombo)(f, "cboPrinter").Items.Clear()
+                             f.Close()
+                         End Sub, n))
+    End Sub
 End Class
