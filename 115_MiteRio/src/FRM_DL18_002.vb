@@ -112,10 +112,12 @@ Public Class FRM_DL18_002
                 ' The section name is this form's name with "002" replaced by "001".
                 ' "FRM_DL18_002" becomes "FRM_DL18_001", so the printer names are stored in that
                 ' form's section. When this runs, m_Joken has already been updated by SetJoken.
-                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
-                                   Replace(Me.Name, "002", "001"),
-                                   MDL_DL18_Main.m_iniKeyPrinterNm(i),
-                                   m_cboPrinter(i).SelectedItem.Text)
+                If m_cboPrinter(i).SelectedItem IsNot Nothing Then
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
+                                       Replace(Me.Name, "002", "001"),
+                                       MDL_DL18_Main.m_iniKeyPrinterNm(i),
+                                       m_cboPrinter(i).SelectedItem.Text)
+                End If
             Next
 
             '入力エリア（共有条件）のiniファイル出力

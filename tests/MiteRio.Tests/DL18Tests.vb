@@ -185,4 +185,15 @@ Public Class DL18Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Syosai_OkWithNoPrinterListed_ClosesWithOk()
+        Using d As New FRM_DL18_002()
+            d.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorCombo)(d, "cboPrinter_Sei").Items.Clear()
+            Ctl(Of Ctl_GcColorCombo)(d, "cboPrinter_Hikae").Items.Clear()
+            Assert.Empty(WithMessages(d, Sub() Ctl(Of Button)(d, "btnOk").PerformClick(), Sub(t) Application.DoEvents()))
+            Assert.Equal(DialogResult.OK, d.DialogResult)
+        End Using
+    End Sub
 End Class
