@@ -136,10 +136,12 @@ Public Class FRM_DL01_002
             For i = 0 To 1
                 ' The section name comes from the form name, so "FRM_DL01_002" becomes
                 ' "FRM_DL01_001". This dialog shares that screen's section.
-                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, _
-                                           Replace(Me.Name, "002", "001"), _
-                                           MDL_DL01_Main.m_iniKeyPrinterNm(i), _
-                                           m_cboPrinter(i).SelectedItem.Text)
+                If m_cboPrinter(i).SelectedItem IsNot Nothing Then
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, _
+                                               Replace(Me.Name, "002", "001"), _
+                                               MDL_DL01_Main.m_iniKeyPrinterNm(i), _
+                                               m_cboPrinter(i).SelectedItem.Text)
+                End If
 
             Next
 
