@@ -141,10 +141,12 @@ Public Class ShippingDetailForm
             '連結出荷用　印刷設定保存
             For i As Integer = 0 To 0
                 'プリンター設定保存
-                Com05.Com05_IniSet(gstrMyPgIniFullPath, _
-                                    Replace(Me.Name, "002", "001"), _
-                                    m_iniKeyPrinterNm(i), _
-                                    m_cboPrinter(i).SelectedItem.Text)
+                If m_cboPrinter(i).SelectedItem IsNot Nothing Then
+                    Com05.Com05_IniSet(gstrMyPgIniFullPath, _
+                                        Replace(Me.Name, "002", "001"), _
+                                        m_iniKeyPrinterNm(i), _
+                                        m_cboPrinter(i).SelectedItem.Text)
+                End If
 
                 Com05.Com05_IniSet(gstrMyPgIniFullPath, _
                                     Replace(Me.Name, "002", "001"), _
