@@ -126,14 +126,17 @@ Public Class DetailForm
             End If
 
             ' Me.Name is "FRM_DL11_002", so these values go under the "FRM_DL11_001" section.
-            ' m_Joken has already been updated by SetJoken at this point. If a combo's
-            ' SelectedItem is Nothing, the exception is shown in Finally and the dialog stays
-            ' open.
-            Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter_Nouhin.SelectedItem.Text)
+            ' m_Joken has already been updated by SetJoken at this point. A combo with nothing
+            ' selected (no printer listed) leaves its printer name unwritten.
+            If Me.cboPrinter_Nouhin.SelectedItem IsNot Nothing Then
+                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), "ZenkaiPrinterName", Me.cboPrinter_Nouhin.SelectedItem.Text)
+            End If
 
             'それぞれのプリンタ名を書き込み
             For i As Integer = 0 To 3
-                Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL11_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                If m_cboPrinter(i).SelectedItem IsNot Nothing Then
+                    Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, Replace(Me.Name, "002", "001"), MDL_DL11_Main.m_iniKeyPrinterNm(i), m_cboPrinter(i).SelectedItem.Text)
+                End If
             Next
 
             ' This runs after SetJoken, so the shared file gets the values just taken from the
