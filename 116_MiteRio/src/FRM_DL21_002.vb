@@ -101,10 +101,12 @@ Public Class FRM_DL21_002
             ' and this bound together.
             For intCnt = 0 To 0
                 '印刷の入力された選択項目をINIファイルに保持する
-                Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
-                                        Replace(Me.Name, "002", "001"),
-                                        MDL_DL21_Main.m_iniKeyPrinterNm(intCnt),
-                                        m_cboPrinter(intCnt).SelectedItem.Text)
+                If m_cboPrinter(intCnt).SelectedItem IsNot Nothing Then
+                    Call Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath,
+                                            Replace(Me.Name, "002", "001"),
+                                            MDL_DL21_Main.m_iniKeyPrinterNm(intCnt),
+                                            m_cboPrinter(intCnt).SelectedItem.Text)
+                End If
             Next
 
             ' The shared settings are written only after the printer name is saved. An exception
