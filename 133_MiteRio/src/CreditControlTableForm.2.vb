@@ -213,8 +213,10 @@ Partial Public Class CreditControlTableForm
                 Exit Sub
             End If
 
-            Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FIXED, _
-                                     CSTR_INI_PRINTER_YOSIN, cboPrinter.SelectedItem.Text)
+            If cboPrinter.SelectedItem IsNot Nothing Then
+                Com05.Com05_IniSet(IniFilePath, CSTR_INI_KEY_SECTION_FIXED, _
+                                         CSTR_INI_PRINTER_YOSIN, cboPrinter.SelectedItem.Text)
+            End If
         Catch ex As Exception
 
             Dim st As StackFrame = New StackTrace().GetFrame(1)
