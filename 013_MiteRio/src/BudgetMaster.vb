@@ -224,7 +224,8 @@ Public Class BudgetMaster
     ''' <summary>
     ''' Fills the table PI_TableNm in the caller's DataSet instead of building BudgetRecords.
     ''' The caller owns PO_Ds and disposes it. The return codes are the same as in the other
-    ''' overload.
+    ''' overload. The settlement date and code range are set into m_Joken; its other filters
+    ''' apply as they stand.
     ''' </summary>
     Public Function GetYsn(ByRef PI_Taisyo As enmYsnType, ByRef PI_SetlYmd As String, ByRef PI_CdFr As String, ByRef PI_CdTo As String, ByRef PO_Ds As DataSet, ByRef PI_TableNm As String, ByRef PO_ErrMsg As String) As Integer
         Dim RtnCd As Com01Def.Com01Err
@@ -242,6 +243,9 @@ Public Class BudgetMaster
             strSQL = ""
 
             'SQL文作成
+            m_Joken.SetlYmd = PI_SetlYmd
+            m_Joken.CodeFrom = PI_CdFr
+            m_Joken.CodeTo = PI_CdTo
             Select Case PI_Taisyo
                 Case enmYsnType.toksk
                     strSQL = FncMakeSqlRead_Toksk()

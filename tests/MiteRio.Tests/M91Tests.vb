@@ -109,4 +109,17 @@ Public Class M91Tests
         Assert.Equal(0, ysn.GetYsn(lst, ""))
         Assert.Equal("ZJ1", lst.Single().BusinessCode)
     End Sub
+
+    <Fact>
+    Public Sub GetYsn_DataSet_TakesTheSettlementDateAndCodeRange()
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, SIYO_KBN, JIGYOU_CD, CNTER) VALUES (@kai, 'ZT91', 'ZT Budget', 'ZTBud', 'ZT91', 1, '', 0)",
+            0, New SqlParameter("@kai", C_KAI)))
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql(
+            "INSERT INTO M91_TOKSK_YOSAN (KAISYA_CD, TOKSK_CD, SETL_YMD, URI_ARA_FL, NEN_YSN, TRK_YMD, MNT_YMD) VALUES (@kai, 'ZT91', '20270399', 0, 700, GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI)))
+        Dim ds As New DataSet
+        Assert.Equal(0, New BudgetMaster(FK01.gcnnMain).GetYsn(BudgetMaster.enmYsnType.toksk, "20270399", "ZT91", "ZT91", ds, "YSN", ""))
+        Assert.Equal(700D, CDec(ds.Tables("YSN").Rows.Cast(Of DataRow).Single()("NEN_YSN")))
+    End Sub
 End Class
