@@ -701,6 +701,17 @@ Public Class BudgetMaster
             FncUpdate = -255
             PO_ErrMsg = ""
 
+            '*** トランザクション開始 ***
+            ' Opened before the lock, so that the UPDLOCK is held until the commit.
+            If PI_CanCommit = True Then
+                RtnCd = _database.BeginTrans
+                If RtnCd <> Com01Def.Com01Err.Ok Then
+                    PO_ErrMsg = "トランザクションの開始に失敗しました。"
+                    Exit Function
+                End If
+                InTrans = True
+            End If
+
             'データロック 
             rtn = FncLockMyRec(PI_Taisyo, PI_UpdStruct, PO_ErrMsg, PI_UpdStruct.CNTER)
             ' 0 lets the update go ahead and -150 switches to an insert. Any other lock
@@ -713,7 +724,7 @@ Public Class BudgetMaster
 
             '他で削除していた場合は追加処理から書く（他の言に合わせるため）
             If rtn = -150 Then
-                rtn = FncInsert(PI_Taisyo, PI_UpdStruct, PI_CanCommit, PO_ErrMsg)   '内部でトランザクション制御している
+                rtn = FncInsert(PI_Taisyo, PI_UpdStruct, False, PO_ErrMsg)   'このメソッドのトランザクションの中で追加する
                 ' On an insert failure this method still returns -255. The insert's own code
                 ' is not passed on; only its message comes back in PO_ErrMsg.
                 If rtn < 0 Then Exit Function
@@ -762,15 +773,6 @@ Public Class BudgetMaster
                 sb.Append(" URI_ARA_FL = " & PI_UpdStruct.URI_ARA_FL & " AND ")
                 sb.Append(" KAISYA_CD = '" & FncEscSql(gstrKaiCd) & "' ")
 
-                '*** トランザクション開始 ***
-                If PI_CanCommit = True Then
-                    RtnCd = _database.BeginTrans
-                    If RtnCd <> Com01Def.Com01Err.Ok Then
-                        PO_ErrMsg = "トランザクションの開始に失敗しました。"
-                        Exit Function
-                    End If
-                    InTrans = True
-                End If
                 '*** DB書き込み ***
                 RtnCd = _database.RunSql(sb.ToString, NoticeCount)
                 If RtnCd = Com01Def.Com01Err.LockErr Then
@@ -793,12 +795,12 @@ Public Class BudgetMaster
                         "コード[" & PI_UpdStruct.Code & "]、売上/粗利[" & PI_UpdStruct.URI_ARA_FL & "])"
                     Exit Function
                 End If
+            End If
 
-                '*** コミット ***
-                If PI_CanCommit = True Then
-                    _database.Commit()
-                    InTrans = False
-                End If
+            '*** コミット ***
+            If PI_CanCommit = True Then
+                _database.Commit()
+                InTrans = False
             End If
 
             FncUpdate = 0      '更新成功
