@@ -954,6 +954,8 @@ Public Class CompanyEditForm
         Try
 
             typData.Initialize()
+            ' This runs on the worker thread, so the controls are read on the screen's thread.
+            Me.Invoke(New MethodInvoker(Sub()
             If lblMode.Text = "新規" Then
                 typData.KousinSiji = MstDef.defKousin.Add
             Else
@@ -979,6 +981,7 @@ Public Class CompanyEditForm
             ' label is hidden in the designer but still serves as storage between load and
             ' save.
             typData.CNTER = CInt(Replace(lblCnter.Text, "回", ""))
+                                        End Sub))
 
             writeList.Add(typData)
 
@@ -995,7 +998,7 @@ Public Class CompanyEditForm
 
         Finally
             If strMsg <> "" Then
-                MessageBox.Show(strMsg, "会社登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(strMsg, "会社登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             End If
         End Try
     End Function
@@ -1059,9 +1062,15 @@ Public Class CompanyEditForm
                 End Select
             Next
 
-            '新規の場合は標準の販売年度を登録する
-            If lblMode.Text = "新規" Then
-                ret = m_clsHanbNdo.FncInsert(m_usrHanb, False, PO_ErrMsg, txtCd.Text)
+            '新規の場合は標準の販売年度を登録する（画面の値は画面のスレッドで読む）
+            Dim blnNew As Boolean
+            Dim strCd As String = ""
+            Me.Invoke(New MethodInvoker(Sub()
+                                            blnNew = (lblMode.Text = "新規")
+                                            strCd = txtCd.Text
+                                        End Sub))
+            If blnNew Then
+                ret = m_clsHanbNdo.FncInsert(m_usrHanb, False, PO_ErrMsg, strCd)
                 If ret < 0 Then
                     Exit Function
                 End If
