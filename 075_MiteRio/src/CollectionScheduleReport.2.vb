@@ -813,9 +813,9 @@ Partial Module CollectionScheduleReport
                 Next
 
                 For y = 0 To dtSIME_YMD.Rows.Count - 1
-                    ' SONOTA takes the first matching row whose KAISYU_SYU_FL is none of "1", "2"
-                    ' or "3".
-                    If CStr(dtSIME_YMD.Rows(y).Item("SEQSK_CD")) = CStr(dtNYUSIME_YOTEITbl.Rows(x).Item("SEQSK_CD")) And CStr(dtSIME_YMD.Rows(y).Item("SIME_YMD")) = CStr(dtNYUSIME_YOTEITbl.Rows(x).Item("SIME_YMD")) And CStr(dtSIME_YMD.Rows(y).Item("KAISYU_SYU_FL")) <> "1" And CStr(dtSIME_YMD.Rows(y).Item("KAISYU_SYU_FL")) <> "2" And CStr(dtSIME_YMD.Rows(y).Item("KAISYU_SYU_FL")) <> "3" Then
+                    ' SONOTA takes the first matching row whose KAISYU_SYU_FL is none of
+                    ' "Furikomi", "Genkin" or "Tegata".
+                    If CStr(dtSIME_YMD.Rows(y).Item("SEQSK_CD")) = CStr(dtNYUSIME_YOTEITbl.Rows(x).Item("SEQSK_CD")) And CStr(dtSIME_YMD.Rows(y).Item("SIME_YMD")) = CStr(dtNYUSIME_YOTEITbl.Rows(x).Item("SIME_YMD")) And CStr(dtSIME_YMD.Rows(y).Item("KAISYU_SYU_FL")) <> "Furikomi" And CStr(dtSIME_YMD.Rows(y).Item("KAISYU_SYU_FL")) <> "Genkin" And CStr(dtSIME_YMD.Rows(y).Item("KAISYU_SYU_FL")) <> "Tegata" Then
                         addKaisyuRow("SONOTA") = CDec(dtSIME_YMD.Rows(y).Item("SONOTA"))
                         Exit For
                     Else

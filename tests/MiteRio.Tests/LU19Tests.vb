@@ -63,6 +63,26 @@ Public Class LU19Tests
     End Sub
 
     <Fact>
+    Public Sub Search_Forecast_SplitCollection_PutsTheOtherKindInSonota()
+        ' 基準額 10,000 超過分は振込、残りは小切手（その他）：30,000 → 振込 20,000・その他 10,000（締日は月末の 99 形式）
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE M23_KAISYU SET HAIBUN_HOU_FL = @h, KIJUN_KIN = @k, KAISYU_SYU_FL_2 = @f2, " &
+            "KAISYU_MON_2 = @m, KAISYU_DAY_2 = @d, KAISYU_SYU_FL_1 = @f1 WHERE KAISYA_CD = @kai", 0,
+            New SqlParameter("@h", CInt(FKDef.genmHaibunHouFl.Over)), New SqlParameter("@k", 10000D), New SqlParameter("@f2", CInt(FKDef.genmKaisyuSyuFl.Furikomi)),
+            New SqlParameter("@m", 1), New SqlParameter("@d", 15), New SqlParameter("@f1", CInt(FKDef.genmKaisyuSyuFl.Kogitte)), New SqlParameter("@kai", C_KAI)))
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE R13_KAISYU_YOTEI SET SIME_YMD = @s WHERE KAISYA_CD = @kai AND SIME_YMD = @old", 0,
+            New SqlParameter("@s", "20261199"), New SqlParameter("@kai", C_KAI), New SqlParameter("@old", "20261130")))
+        Using f As New CollectionPlanForm()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Ctl_GcColorDate_NoFormat)(f, "txtSiteiYm").Value = New Date(2026, 12, 1)
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(texts) Application.DoEvents()))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").Sheets.Cast(Of SheetView).Single(Function(s) s.SheetName = "担当Z75")
+            Dim num = Function(c As Integer) Decimal.Parse(sh.Cells(0, c).Text, NumberStyles.Any, CultureInfo.InvariantCulture)
+            Assert.Equal({30000D, 0D, 20000D, 0D, 10000D}, {num(7), num(8), num(9), num(10), num(11)})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_ReversedBillingRange_IsRefused()
         Using f As New CollectionPlanForm()
             f.Show()
