@@ -407,7 +407,7 @@ Partial Public Class DeliveryInvoicePrintForm
             ' handled stay printed and flagged.
             For i As Integer = 0 To 3
                 ' 印刷対象ならレポート記録
-                If arrPrintNM(i) <> "" Then
+                If m_chkInsatuOn(i).Checked Then
                     m_nowDocNm = m_docNm(i)     ' WEB用帳票名
 
                     'v1.04 印刷対象ならプリンタ設定
