@@ -355,8 +355,8 @@ Module StockDataAccess
             strSQL.AppendLine(" M50.KAISYA_CD = '" & FK01.gstrKaiCd & "' ")
 
             '' SQL実行
-            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "M52_HIN") < 0 Then
-                PO_ErrMsg = "商品マスタの読み込みに失敗しました"
+            If FK01.gcnnMain.ExecuteAdapter(strSQL.ToString, PO_ds, "M50_SOUKO") < 0 Then
+                PO_ErrMsg = "倉庫マスタの読み込みに失敗しました"
                 Exit Try
             End If
 

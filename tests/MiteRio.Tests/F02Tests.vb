@@ -206,4 +206,16 @@ Public Class F02Tests
         Assert.Empty(Stock())
     End Sub
 
+    ''' <summary>商品マスタと倉庫マスタを1つのデータセットに読むと、倉庫は倉庫マスタの表（M50_SOUKO）に入り、商品の表に混じらないこと</summary>
+    <Fact>
+    Public Sub ReadProductsAndWarehousesIntoOneDataSet_KeepsWarehousesInTheirOwnTable()
+        Dim t As Type = GetType(OpeningStockForm).Assembly.GetType("MiteRio.StockDataAccess")
+        Dim args() As Object = {New DataSet, ""}
+        Assert.Equal(0, CInt(t.GetMethod("Read_M52_HIN").Invoke(Nothing, args)))
+        Assert.Equal(0, CInt(t.GetMethod("Read_M50_SOUKO").Invoke(Nothing, args)))
+        Dim ds As DataSet = CType(args(0), DataSet)
+        Assert.Contains("ZTW02", ds.Tables("M50_SOUKO").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("SOUKO_CD")).Trim))
+        Assert.Empty(ds.Tables("M52_HIN").Select("HIN_CD IS NULL"))
+    End Sub
+
 End Class
