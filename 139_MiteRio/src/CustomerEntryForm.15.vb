@@ -134,7 +134,7 @@ Partial Public Class CustomerEntryForm
                     .Cells(PI_SpdRowNo, 60).Text = GetValListNm(m_listTesuuryoFl, MstToksk.OyaData.TESUURYO_FL)
                     .Cells(PI_SpdRowNo, 61).Value = MstToksk.OyaData.TEGATA_SITE
                     .Cells(PI_SpdRowNo, 62).Text = MstToksk.OyaData.KOZA_CD
-                    .Cells(PI_SpdRowNo, 62).Text = MstToksk.OyaData.KOZA_NM
+                    .Cells(PI_SpdRowNo, 63).Text = MstToksk.OyaData.KOZA_NM
                     .Cells(PI_SpdRowNo, 66).Text = MstToksk.OyaData.IRAININ_NM.Trim
 
                     '自動引落

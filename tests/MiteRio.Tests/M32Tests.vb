@@ -24,6 +24,7 @@ Public Class M32Tests
         FK01.gcnnMain.RunSql("DELETE FROM M32_TOKSK WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'Z139%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM MR32_TOKSK_LOG WHERE KAISYA_CD = @kai AND TOKSK_CD LIKE 'Z139%'", 0, New SqlParameter("@kai", C_KAI))
         FK01.gcnnMain.RunSql("DELETE FROM M63_SEQSK_ZAN WHERE KAISYA_CD = @kai AND SEQSK_CD LIKE 'Z139%'", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("DELETE FROM M24_KOZA WHERE KAISYA_CD = @kai AND KOZA_CD LIKE 'Z139%'", 0, New SqlParameter("@kai", C_KAI))
         For Each tbl As String In New String() {"C16_OPERATION_LOG", "C14_ACTIVE_PG"}
             FK01.gcnnMain.RunSql("DELETE FROM " & tbl & " WHERE KAISYA_CD = @kai AND TANID LIKE 'ZT%'", 0, New SqlParameter("@kai", C_KAI))
         Next
@@ -133,6 +134,28 @@ Public Class M32Tests
             Assert.Contains("締日は　締日1＜締日2＜締日3　でなければいけません",
                             WithMessages(f, Sub() Invoke(f, "btnOk_Click", f, EventArgs.Empty), Sub(t) Application.DoEvents()))
             Assert.NotEqual(DialogResult.OK, f.DialogResult)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' 一覧の行に請求先（口座 Z139K を持つ得意先）の項目を読み込むと、口座コードと口座名がそれぞれの列（62・63）に入る
+    ''' </summary>
+    <Fact>
+    Public Sub Itiran_ParentFields_KeepAccountCodeAndName()
+        FK01.gcnnMain.RunSql("INSERT INTO M24_KOZA (KAISYA_CD, KOZA_CD, KOZA_NM, SIYO_KBN) VALUES (@kai, 'Z139K', 'Z139口座', 1)", 0, New SqlParameter("@kai", C_KAI))
+        FK01.gcnnMain.RunSql("INSERT INTO M32_TOKSK (KAISYA_CD, TOKSK_CD, TOKSK_NM1, TOKSK_RM, SEQSK_CD, OYA_FL, SIYO_KBN, KOZA_CD, CNTER, TRK_YMD, MNT_YMD) VALUES (@kai, 'Z139P', '請求先', '請求先', 'Z139P', 1, 1, 'Z139K', 0, @d, @d)",
+                             0, New SqlParameter("@kai", C_KAI), New SqlParameter("@d", Now))
+        Using f As New CustomerEntryForm()
+            f.Show()
+            Application.DoEvents()
+            Invoke(f, "ShowItiranPanel")
+            Dim sv As FarPoint.Win.Spread.SheetView = Ctl(Of FarPoint.Win.Spread.FpSpread)(f, "spdMaster").ActiveSheet
+            If sv.RowCount = 0 Then sv.RowCount = 1
+            Dim args As Object() = {"Z139P", 0, ""}
+            f.GetType().GetMethod("ReadOyaIzonKoumoku", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args)
+            Assert.Equal("", CStr(args(2)))
+            Assert.Equal("Z139K", sv.Cells(0, 62).Text.Trim)
+            Assert.Equal("Z139口座", sv.Cells(0, 63).Text.Trim)
         End Using
     End Sub
 End Class
