@@ -357,7 +357,7 @@ Partial Public Class FRM_M42_001
 
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            Call Ani_ProgressRev1.EndDsp()
+            Call Ani_ProgressRev1.StartDsp()
 
             Select Case m_curTaisyo
                 Case enmTaisyo.Itiran

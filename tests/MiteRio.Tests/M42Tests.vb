@@ -202,4 +202,21 @@ Public Class M42Tests
             Assert.Equal({"mailto:buy@zq144.example.jp"}, Opened(Sub() Ctl(Of Button)(f, "btnMail").PerformClick()))
         End Using
     End Sub
+
+    ''' <summary>登録（F5）で入力チェックが通ると、更新の非同期処理の間は処理中の表示が動いている</summary>
+    <Fact>
+    Public Sub F5_ShowsProgressWhileSaving()
+        Using f As New FRM_M42_001()
+            f.Show()
+            Application.DoEvents()
+            Invoke(f, "ShowItiranPanel")
+            Dim prog As Control = Ctl(Of Control)(f, "Ani_ProgressRev1")
+            Dim running As Boolean = False
+            ProgramTestBase.WithMessages(f, Sub()
+                                                Invoke(f, "SubF5Syori")
+                                                running = CBool(prog.GetType().GetField("m_Running", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(prog))
+                                            End Sub, Sub(texts) WaitIdle(f))
+            Assert.True(running)
+        End Using
+    End Sub
 End Class
