@@ -379,7 +379,7 @@ Public Class FRM_M64_002
                     strData = ""
                     For j = 0 To PI_OutList.Count - 1
                         If j <> 0 Then strData = strData & PI_Kugiri
-                        strData = strData & PI_OutList(j).JpnColNm
+                        strData = strData & PI_Kakomi & PI_OutList(j).JpnColNm & PI_Kakomi
                     Next j
                     SW.WriteLine(strData)
                 End If

@@ -78,4 +78,23 @@ Public Class M64Tests
             Assert.Contains("支払先の範囲指定が不正です", msgs)
         End Using
     End Sub
+
+    ''' <summary>テキスト出力（列見出しあり・区切りはカンマ・囲みは "）では、見出しの行もデータの行と同じく各項目が " で囲まれる</summary>
+    <Fact>
+    Public Sub TextOutput_Comma_TitlesAreEnclosedLikeTheData()
+        GetType(FRM_M64_002).Assembly.GetType("MiteRio.MDL_M64_Main").GetField("m_clsSirsk").SetValue(Nothing, New CLS_M42_Sirsk(FK01.gcnnMain))
+        Using f As New FRM_M64_002()
+            f.Show()
+            Application.DoEvents()
+            Ctl(Of Control)(f, "txtSirskCdFrom").Text = "ZQ64A"
+            Ctl(Of Control)(f, "txtSirskCdTo").Text = "ZQ64B"
+            CallByName(Ctl(Of Control)(f, "radShift_JIS"), "Checked", CallType.Let, True)
+            Dim cols As New List(Of MstDef.gtypMstListKoumoku)
+            Invoke(f, "CreateKoumokuList", cols)
+            Dim fn As String = IO.Path.Combine(m_dir, "out.txt")
+            Dim args As Object() = {cols.GetRange(0, 2), fn, True, ",", """", ""}
+            Assert.Equal(0, CInt(f.GetType().GetMethod("MakeTxt", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args)))
+            Assert.Equal({"""支払先コード"",""支払先略名""", """ZQ64A"",""ZQ64A"""}, IO.File.ReadAllLines(fn, Text.Encoding.GetEncoding("shift_jis")))
+        End Using
+    End Sub
 End Class
