@@ -42,6 +42,10 @@ Public Class FRM_FK13
     ''' This stays 0 until MyInitialize reads the display digit setting.
     ''' </summary>
     Private m_nZaikoSyosuKeta As Integer = 0
+    ''' <summary>
+    ''' The Meisai index of each detail row, since all-zero warehouses get no row.
+    ''' </summary>
+    Private m_RowMeisaiIdx As New List(Of Integer)
 
 #Region "初期処理"
     Public Sub New()
@@ -328,6 +332,7 @@ Public Class FRM_FK13
 
                                 '選択可否
                                 Call SpdComm.SetCellValue_Integer(spd1_Main, intRow, CInt(colIdx.CanSelect), CInt(.CanSelect), False)
+                                m_RowMeisaiIdx.Add(i)
                                 intRow = intRow + 1
                             End With
                         Next
@@ -399,10 +404,10 @@ Public Class FRM_FK13
                     If Not .Meisai Is Nothing Then
                         '事前選択がある場合
                         If Trim(.InitSel_SOUKO_CD) <> "" Then
-                            ' A warehouse passed in by the caller is matched on trimmed code, and
-                            ' the first match wins.
-                            For j = 0 To .Meisai.Length - 1
-                                With .Meisai(j)
+                            ' A warehouse passed in by the caller is matched on trimmed code among
+                            ' the rows shown, and the first match wins.
+                            For j = 0 To m_RowMeisaiIdx.Count - 1
+                                With .Meisai(m_RowMeisaiIdx(j))
                                     If Trim(.SOUKO_CD) = Trim(FK13.m_SansyoInfo.InitSel_SOUKO_CD) Then
                                         intDefaultSel = j
                                         Exit For
@@ -410,12 +415,12 @@ Public Class FRM_FK13
                                 End With
                             Next
                         End If
-                        ' Without a match, the first selectable warehouse is chosen, and failing
+                        ' Without a match, the first selectable row is chosen, and failing
                         ' that, the first one.
                         If intDefaultSel = -1 Then
                             'デフォルト選択
-                            For i = 0 To .Meisai.Length - 1
-                                With .Meisai(i)
+                            For i = 0 To m_RowMeisaiIdx.Count - 1
+                                With .Meisai(m_RowMeisaiIdx(i))
                                     If .CanSelect Then
                                         intDefaultSel = i
                                         Exit For
@@ -440,7 +445,7 @@ Public Class FRM_FK13
                 With FK13.m_SansyoInfo
                     If .CanSelect Then
                         '選択可否
-                        If intDefaultSel >= 0 AndAlso .Meisai(intDefaultSel).CanSelect Then
+                        If intDefaultSel >= 0 AndAlso intDefaultSel < m_RowMeisaiIdx.Count AndAlso .Meisai(m_RowMeisaiIdx(intDefaultSel)).CanSelect Then
                             btnSelect.Enabled = True
                         End If
                     End If
@@ -469,12 +474,12 @@ Public Class FRM_FK13
             If spd1_Main.RowCount = 0 OrElse
                 spd1_Main.ActiveRowIndex < 0 OrElse
                 spd1_Main.ActiveRowIndex = spd1_Main.RowCount - 1 OrElse
-                Not FK13.m_SansyoInfo.Meisai(spd1_Main.ActiveRowIndex).CanSelect Then
+                Not FK13.m_SansyoInfo.Meisai(m_RowMeisaiIdx(spd1_Main.ActiveRowIndex)).CanSelect Then
                 Exit Try
             End If
 
             Dim kaMeisai As gtypFK13Meisai = Nothing
-            kaMeisai = FK13.m_SansyoInfo.Meisai(spd1_Main.ActiveRowIndex)
+            kaMeisai = FK13.m_SansyoInfo.Meisai(m_RowMeisaiIdx(spd1_Main.ActiveRowIndex))
 
             With FK13.m_SansyoInfo
                 ' IsSelected is set only here. Cancel and Escape close without it, which is how
