@@ -217,7 +217,7 @@ Public Class FRM_FK13
             If e.NewRow = spd1_Main.RowCount - 1 Then
                 btnSelect.Enabled = False
             Else
-                btnSelect.Enabled = FK13.m_SansyoInfo.Meisai(e.NewRow).CanSelect
+                btnSelect.Enabled = FK13.m_SansyoInfo.Meisai(m_RowMeisaiIdx(e.NewRow)).CanSelect
             End If
         End If
     End Sub

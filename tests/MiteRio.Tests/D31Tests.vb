@@ -328,7 +328,7 @@ Public Class D31Tests
         Assert.Equal({"Ｚ納入先", "Ｚ担当"}, {FK05.m_SansyoInfo.DataLst(0).Fld_6, FK05.m_SansyoInfo.DataLst(0).Fld_7})
     End Sub
 
-    ''' <summary>倉庫別在庫一覧（FRM_FK13）：全てゼロで出ない倉庫 ZTZ の後の倉庫 ZTB は1行目に出て、その行で選ぶと ZTB が返る</summary>
+    ''' <summary>倉庫別在庫一覧（FRM_FK13）：全てゼロで出ない倉庫 ZTZ の後の倉庫 ZTB は1行目に出て、その行に移ると選択ボタンが使え、選ぶと ZTB が返る</summary>
     <Fact>
     Public Sub StockBox_RowAfterAnAllZeroWarehouse_ReturnsItsWarehouse()
         Dim z, b As FK13.gtypFK13Meisai
@@ -339,6 +339,8 @@ Public Class D31Tests
         FK13.m_SansyoInfo.CanSelect = True
         Using f As New FRM_FK13()
             f.Show()
+            Invoke(f, "spd1_LeaveCell", Nothing, New LeaveCellEventArgs(Nothing, 0, 0, 0, 0))
+            Assert.True(Ctl(Of Button)(f, "btnSelect").Enabled)
             Invoke(f, "SelectData")
         End Using
         Assert.Equal("ZTB", FK13.m_SansyoInfo.SelData.SOUKO_CD)
