@@ -1767,7 +1767,7 @@ Module PaymentDetailModule
                 RET.cellWidth = 90
             Case "摘要１"
                 RET.fieldNm = "TEKI_NM1"
-                RET.fieldSQL = "H.TEKI_NM"
+                RET.fieldSQL = "H.TEKI_NM1"
                 RET.cellWidth = 150
             Case "摘要２"
                 RET.fieldNm = "TEKI_NM2"

@@ -65,6 +65,31 @@ Public Class LS04Tests
     End Sub
 
     <Fact>
+    Public Sub Search_WithTekiyou1Column_ShowsTheSlipsTekiyou()
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.RunSql("UPDATE D81_SHA_HD SET TEKI_NM1 = N'Z摘要一' WHERE KAISYA_CD = @kai", 0, New SqlParameter("@kai", C_KAI)))
+        Using f As New PaymentDetailForm()
+            f.Show()
+            Application.DoEvents()
+            '詳細設定の出力項目の先頭を 摘要１ に変えて OK
+            Using d As New LedgerSearchForm(Ctl(Of Ctl_GcColorCombo)(f, "cboJoken").SelectedItem.Text)
+                d.Show()
+                Application.DoEvents()
+                Dim cell = Ctl(Of FpSpread)(d, "spdOutputItem").ActiveSheet.Cells(0, 0)
+                cell.Tag = "摘要１"
+                cell.Text = "摘要１"
+                Ctl(Of Button)(d, "btnOk").PerformClick()
+            End Using
+            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20261201"
+            Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20261231"
+            Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(m) Application.DoEvents()))
+
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+            Assert.Contains("Z摘要一", From r In Enumerable.Range(0, sh.RowCount) From c In Enumerable.Range(0, sh.ColumnCount)
+                                      Select sh.Cells(r, c).Text.Trim())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Search_ReversedPeriod_IsRefused()
         Using f As New PaymentDetailForm()
             f.Show()
