@@ -67,7 +67,7 @@ Partial Public Class FRM_LS31_001
             End If
 
             If w_Ret = Com01Def.Com01Err.Inv Then
-                ReadPgHandle = C_DSN_COLS_KESIARI
+                ReadPgHandle = Com01Def.Com01Err.Inv
                 Exit Try
             End If
 
