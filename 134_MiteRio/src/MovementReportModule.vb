@@ -2018,7 +2018,7 @@ Module MovementReportModule
                         .DesignSheetNm = "入出庫合計表"
                         .PageRowCount = 56
                         .DataStartLine = 8
-                        .Key(1) = "倉庫"
+                        .Key(1) = "出庫倉庫"
                         .Key(2) = "商品"
                         ' With no key 3, SetOtherValue inserts only key-1 subtotals.
                         .Key(3) = ""
