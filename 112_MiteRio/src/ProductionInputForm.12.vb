@@ -491,7 +491,7 @@ Partial Public Class ProductionInputForm
             End With
 
             'マスタ除外無で完成品の商品マスタ取得
-            intRet = FK02.FK02_Search_Hin(txtKanseihinCd.Text, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
+            intRet = FK02.FK02_Search_Hin(txtKanseihinCd.Text, False, FK02.FK02Siyokbn.SiyoAll, "", "", "", 0, 0, 0, "", 0, 0, 0, 0)
             If intRet <> 0 Then
                 ' The slip exists but its item record is gone, so this is reported as a system
                 ' error rather than an input error.

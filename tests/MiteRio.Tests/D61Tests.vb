@@ -43,8 +43,7 @@ Public Class D61Tests
         Next
     End Sub
 
-    <Fact>
-    Public Sub F5_ProductWithBillOfMaterials_SavesSlipAndMovesStock()
+    Private Shared Sub AddMasters()
         Run("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SIYO_KBN) VALUES (@kai, @souko, N'生産倉庫', N'生産倉庫', 1)")
         Run("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KOUSEI_FL, ZAIKO_YOUHI, SOUKO_CD, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI)" &
             " VALUES (@kai, 'ZH61K', N'完成品', N'完成品', 1, 1, @souko, 1, N'個', 300)")
@@ -52,15 +51,25 @@ Public Class D61Tests
             " VALUES (@kai, 'ZH61B', N'部材', N'部材', 0, 1, @souko, 1, N'個', 100)")
         Run("INSERT INTO M59_KOUSEI_HD (KAISYA_CD, KANSEIHIN_CD, KOUSEI_FL) VALUES (@kai, 'ZH61K', 1)")
         Run("INSERT INTO M59_KOUSEI_BD (KAISYA_CD, KANSEIHIN_CD, LINE_NO, HIN_CD, SUR, JUR, IRI_SUR, CASE_SUR, KOUSEI_FL) VALUES (@kai, 'ZH61K', 1, 'ZH61B', 2, 0, 0, 0, 1)")
+    End Sub
+
+    ''' <summary>完成品 ZH61K を入れて Enter（構成から部材の明細を作る）</summary>
+    Private Shared Sub EnterProduct(ByVal f As ProductionInputForm)
+        f.Show()
+        Application.DoEvents()
+        Dim cd As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtKanseihinCd")
+        cd.Text = "ZH61K"
+        cd.Modified = True
+        Dim msgs As List(Of String) = WithMessages(f, Sub() Invoke(f, "txtKanseihinCd_KeyDown", cd, New KeyEventArgs(Keys.Enter)), Sub(t) Application.DoEvents())
+        Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m)))
+    End Sub
+
+    <Fact>
+    Public Sub F5_ProductWithBillOfMaterials_SavesSlipAndMovesStock()
+        AddMasters()
         Dim msgs As List(Of String)
         Using f As New ProductionInputForm()
-            f.Show()
-            Application.DoEvents()
-            Dim cd As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtKanseihinCd")
-            cd.Text = "ZH61K"
-            cd.Modified = True
-            msgs = WithMessages(f, Sub() Invoke(f, "txtKanseihinCd_KeyDown", cd, New KeyEventArgs(Keys.Enter)), Sub(t) Application.DoEvents())
-            Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m)))
+            EnterProduct(f)
             msgs = WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
         End Using
         Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m) AndAlso m.Contains("失敗")))
@@ -74,6 +83,26 @@ Public Class D61Tests
         Assert.Equal(-2D, CDec(rows(0)("SUR")))
         Assert.Equal("ZH61K", rows(1)("HIN_CD").ToString.Trim)
         Assert.Equal(1D, CDec(rows(1)("SUR")))
+    End Sub
+
+    ''' <summary>完成品を使用しない（SIYO_KBN 0）にしたあとでも、その生産伝票を修正（F8）で呼び出せる</summary>
+    <Fact>
+    Public Sub F8_ProductSetOutOfUse_OpensSlip()
+        AddMasters()
+        Dim msgs As List(Of String)
+        Using f As New ProductionInputForm()
+            EnterProduct(f)
+            WithMessages(f, Sub() Invoke(f, "SubF5Syori"))
+            Run("UPDATE M52_HIN SET SIYO_KBN = 0 WHERE KAISYA_CD = @kai AND HIN_CD = 'ZH61K'")
+            Dim ds As New DataSet
+            Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter("SELECT DEN_NO FROM D61_PRD_HD WHERE KAISYA_CD = @kai AND KANSEIHIN_CD = 'ZH61K'", ds, "D61", New SqlParameter("@kai", C_KAI)))
+            Invoke(f, "SubF8Syori")
+            Dim no As Ctl_GcColorText = Ctl(Of Ctl_GcColorText)(f, "txtDenNo")
+            no.Text = ds.Tables("D61").Rows(0)("DEN_NO").ToString.Trim
+            no.Modified = True
+            msgs = WithMessages(f, Sub() Invoke(f, "txtDenNo_KeyDown", no, New KeyEventArgs(Keys.Enter)), Sub(t) Application.DoEvents())
+        End Using
+        Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m)))
     End Sub
 
 End Class
