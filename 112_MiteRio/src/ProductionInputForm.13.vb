@@ -187,6 +187,16 @@ Partial Public Class ProductionInputForm
                     End With
 
                     '単価を更新する
+                    ' An A11 line's cost price is worked out again from its item, as a change of its
+                    ' price type does; WW_NeedUpdate tells whether it changed.
+                    WW_NeedUpdate = False
+                    If WW_Text = "A11" AndAlso WW_Btu_HinCd <> "" _
+                    AndAlso FK02.FK02_Search_Hin(WW_Btu_HinCd, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0) = 0 Then
+                        SpdInput_On_GTankaFl(WW_RowIdx, FK02.gusrFK02_Hin, False)
+                        With .Fld(fldId.TANKA)
+                            WW_NeedUpdate = (SpdComm.GetCellValue_Decimal(spd1_Main, WW_RowIdx + .Dan, .Retu) <> WW_Btu_Tanka)
+                        End With
+                    End If
                     If WW_NeedUpdate Then
                         ' The price is written whether or not the line is marked deleted; only
                         ' non-deleted lines add to the return value.

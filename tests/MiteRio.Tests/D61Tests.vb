@@ -47,8 +47,8 @@ Public Class D61Tests
         Run("INSERT INTO M50_SOUKO (KAISYA_CD, SOUKO_CD, SOUKO_NM, SOUKO_RM, SIYO_KBN) VALUES (@kai, @souko, N'生産倉庫', N'生産倉庫', 1)")
         Run("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KOUSEI_FL, ZAIKO_YOUHI, SOUKO_CD, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI)" &
             " VALUES (@kai, 'ZH61K', N'完成品', N'完成品', 1, 1, @souko, 1, N'個', 300)")
-        Run("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KOUSEI_FL, ZAIKO_YOUHI, SOUKO_CD, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI)" &
-            " VALUES (@kai, 'ZH61B', N'部材', N'部材', 0, 1, @souko, 1, N'個', 100)")
+        Run("INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, KOUSEI_FL, ZAIKO_YOUHI, SOUKO_CD, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI, G_TANKA_FL)" &
+            " VALUES (@kai, 'ZH61B', N'部材', N'部材', 0, 1, @souko, 1, N'個', 100, 'P')")
         Run("INSERT INTO M59_KOUSEI_HD (KAISYA_CD, KANSEIHIN_CD, KOUSEI_FL) VALUES (@kai, 'ZH61K', 1)")
         Run("INSERT INTO M59_KOUSEI_BD (KAISYA_CD, KANSEIHIN_CD, LINE_NO, HIN_CD, SUR, JUR, IRI_SUR, CASE_SUR, KOUSEI_FL) VALUES (@kai, 'ZH61K', 1, 'ZH61B', 2, 0, 0, 0, 1)")
     End Sub
@@ -103,6 +103,23 @@ Public Class D61Tests
             msgs = WithMessages(f, Sub() Invoke(f, "txtDenNo_KeyDown", no, New KeyEventArgs(Keys.Enter)), Sub(t) Application.DoEvents())
         End Using
         Assert.Empty(msgs.Where(Function(m) Not String.IsNullOrEmpty(m)))
+    End Sub
+
+    ''' <summary>部材の標準原価を 100 から 150 に変えてから生産開始日を変えると、部材の明細の単価が 150、金額が 300 になる</summary>
+    <Fact>
+    Public Sub StartYmdChanged_RepricesComponentLine()
+        AddMasters()
+        Using f As New ProductionInputForm()
+            EnterProduct(f)
+            Run("UPDATE M52_HIN SET HGEN_TNK_NUKI = 150 WHERE KAISYA_CD = @kai AND HIN_CD = 'ZH61B'")
+            Dim ymd As Ctl_GcColorDate = Ctl(Of Ctl_GcColorDate)(f, "txtStartYmd")
+            ymd.Value = Date.Today.AddDays(-1)
+            ymd.Modified = True
+            Invoke(f, "txtStartYmd_Validated", ymd, EventArgs.Empty)
+            Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+            Assert.Equal(150D, SpdComm.GetCellValue_Decimal(f.spd1_Main, info.Fld(16).Dan, info.Fld(16).Retu))
+            Assert.Equal(300D, SpdComm.GetCellValue_Decimal(f.spd1_Main, info.Fld(17).Dan, info.Fld(17).Retu))
+        End Using
     End Sub
 
 End Class
