@@ -1023,9 +1023,9 @@ Public Class FRM_DL01_001
             ' throws into the Catch.
             FK01_WriteOpeLog("発行", "1行目の見積No: " & CStr(m_dtMeisai.Rows(0)("MIT_NO")).Trim & ", 指定伝票件数: " & m_dtPrintOn.Rows.Count)
             For i = 0 To 1
-                ' An empty name skips that copy. It is empty when the box is unchecked, and also
-                ' when no printer was found while preview is on.
-                If tmp(i) <> "" Then
+                ' An unchecked copy is skipped. A checked one runs even with an empty printer name,
+                ' which CheckZenkaiPritner leaves only when preview is on.
+                If m_chkInsatuOn(i).Checked Then
                     m_nowDocNm = docNm(i)
 
                     ' The copy is printed on its own printer by making that printer the Windows
