@@ -307,8 +307,9 @@ Partial Public Class FRM_DL18_001
                     m_dtPrintOn.Rows(i)("Sumi") = 0
                 Next
 
-                ' A side with no printer name from the previous-printer check is skipped.
-                If wDeviceName(intib) <> "" Then
+                ' An unchecked side is skipped. A checked side runs even with an empty printer name,
+                ' which CheckZenkaiPritner leaves only when preview is on.
+                If m_chkInsatuOn(intib).Checked Then
 
                     'シート名設定
                     m_nowDocNm = wSheetNm(intib)
