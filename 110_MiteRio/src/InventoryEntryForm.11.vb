@@ -452,6 +452,7 @@ Partial Public Class InventoryEntryForm
                 ' Each record spans DanSuu rows. Fld(n).Dan is the row offset inside the record
                 ' and Fld(n).Retu is the column.
                 For WW_IntVal = 0 To (WW_SprtRowMax - (.DanSuu - 1)) Step .DanSuu
+                    WW_ValChanged = False
                     WW_G_TanSumiFl = SpdComm.GetCellValue_Boolean(spd1_Main, WW_IntVal + .Fld(0).Dan, .Fld(0).Retu)
                     WW_DenkuCd = SpdComm.GetCellValue_String(spd1_Main, WW_IntVal + .Fld(23).Dan, .Fld(23).Retu)
                     WW_DenkuCdIdx = FK07.FK07_GetDenkuIdx(m_Denku, WW_DenkuCd)
@@ -471,7 +472,8 @@ Partial Public Class InventoryEntryForm
                             Case FKDef.genmGenkaHou.LastSir, FKDef.genmGenkaHou.SoukoMovingAvg, FKDef.genmGenkaHou.MonthAvg
                                 WW_GenkaTnk = SpdComm.GetCellValue_Decimal(spd1_Main, WW_IntVal + .Fld(34).Dan, .Fld(34).Retu)
                             Case Else
-                                '基本的に何もしない
+                                '基本的に何もしない（この行の単価はそのまま）
+                                Continue For
                         End Select
 
                         Select Case WW_DenkuCd

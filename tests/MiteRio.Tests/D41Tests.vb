@@ -10,7 +10,7 @@ Imports Xunit
 ''' 画面は Main と同じく New InventoryEntryForm で作って表示し（新規・処理区分＝入庫処理）、入庫倉庫を入れて Enter（明細入力へ）、
 ''' 1行目に商品コードと数量を入れて F5 の処理を呼ぶ（表示が要る：xvfb-run）。
 ''' SQL Server の代替（stubs/sqlserver）と db/ の基本データが前提。会社 0001・担当者 9999 で、
-''' 倉庫 ZS41・商品 ZH41 を作り、その倉庫の入出庫伝票とともに後で消す。
+''' 倉庫 ZS41・商品 ZH41（と ZH41 で始まる商品）を作り、その倉庫の入出庫伝票とともに後で消す。
 ''' </summary>
 <Collection("FK01")>
 Public Class D41Tests
@@ -32,7 +32,7 @@ Public Class D41Tests
                 "DELETE FROM DR41_NYUSYU_HD_LOG WHERE KAISYA_CD = @kai AND NYUSOUKO_CD = @souko",
                 "DELETE FROM D42_NYUSYU_BD WHERE KAISYA_CD = @kai AND DATA_NO IN " & C_DATA,
                 "DELETE FROM D41_NYUSYU_HD WHERE KAISYA_CD = @kai AND NYUSOUKO_CD = @souko",
-                "DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND HIN_CD = @hin",
+                "DELETE FROM M52_HIN WHERE KAISYA_CD = @kai AND LEFT(HIN_CD, 4) = @hin",
                 "DELETE FROM M50_SOUKO WHERE KAISYA_CD = @kai AND SOUKO_CD = @souko"}
             FK01.gcnnMain.RunSql(sql, 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO), New SqlParameter("@hin", C_HIN))
         Next
@@ -107,6 +107,60 @@ Public Class D41Tests
         Assert.Equal(100D, CDec(rows(0)("TANKA")))
         Assert.Equal(5D * SurFugo711(), CDec(rows(0)("SUR")))
         Assert.Equal(500D * SurFugo711(), CDec(rows(0)("KIN")))
+    End Sub
+
+    ''' <summary>商品1件（在庫管理する、単位 個、単位重量 3、標準原価 100）：原価方法・ロット区分・金額端数処理・在庫単価を指定</summary>
+    Private Shared Sub AddHin(ByVal PI_Cd As String, ByVal PI_GenkaHou As Integer, ByVal PI_LotFl As Integer, ByVal PI_KngHsuFl As Integer, ByVal PI_ZaikoTnk As Decimal)
+        Assert.Equal(0, CInt(FK01.gcnnMain.RunSql(
+            "INSERT INTO M52_HIN (KAISYA_CD, HIN_CD, HIN_NM, HIN_RM, ZAIKO_YOUHI, LOT_FL, GENKA_HOU, KNG_HSU_FL, TANI_JUR, SIYO_KBN, TANI_NM, HGEN_TNK_NUKI, ZAIKO_TNK_NUKI, TRK_YMD, MNT_YMD)" &
+            " VALUES (@kai, @cd, @cd, @cd, 1, @lot, @hou, @hsu, 3, 1, @tani, 100, @zai, GETDATE(), GETDATE())",
+            0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", PI_Cd), New SqlParameter("@lot", PI_LotFl), New SqlParameter("@hou", PI_GenkaHou),
+            New SqlParameter("@hsu", PI_KngHsuFl), New SqlParameter("@tani", "個"), New SqlParameter("@zai", PI_ZaikoTnk))))
+    End Sub
+
+    ''' <summary>新規の入庫伝票を Main と同じく開き、入庫倉庫を入れて Enter（明細入力へ）</summary>
+    Private Shared Function OpenReceipt() As InventoryEntryForm
+        Dim f As New InventoryEntryForm()
+        f.Show()
+        Application.DoEvents()
+        Dim souko As Ctl_GcColorText = Member(Of Ctl_GcColorText)(f, "txtNyuSoukoCd")
+        souko.Text = C_SOUKO
+        souko.Modified = True
+        Invoke(f, "txtNyuSoukoCd_KeyDown", souko, New KeyEventArgs(Keys.Enter))
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>明細 PI_Line（2段）に商品コードを入れたときの処理、数量 1 を入れたときの処理</summary>
+    Private Shared Sub AddLine(ByVal PI_Form As InventoryEntryForm, ByVal PI_Line As Integer, ByVal PI_Hin As String)
+        Dim sh As SheetView = Member(Of SheetView)(PI_Form, "spd1_Main")
+        Assert.Equal(0, FK02.FK02_Search_Hin(PI_Hin, False, FK02.FK02Siyokbn.SiyoOn, "", "", "", 0, 0, 0, "", 0, 0, 0, 0))
+        sh.Cells(PI_Line * 2, 2).Text = PI_Hin
+        Invoke(PI_Form, "SpdInput_On_HinCd_Input", PI_Line * 2, FK02.gusrFK02_Hin, True)
+        sh.Cells(PI_Line * 2 + 1, 9).Value = SurFugo711()
+        Invoke(PI_Form, "SpdInput_On_Sur", PI_Line * 2, True)
+    End Sub
+
+    <Fact>
+    Public Sub CostDateChange_LeavesLotCostLineAndTypedAmount()
+        AddMasters()
+        AddHin(C_HIN & "S", FKDef.genmGenkaHou.LastSir, 0, 0, 70D)
+        AddHin(C_HIN & "L", FKDef.genmGenkaHou.Lot, 1, 0, 0D)
+        Using f As InventoryEntryForm = OpenReceipt()
+            Dim sh As SheetView = Member(Of SheetView)(f, "spd1_Main")
+            AddLine(f, 0, C_HIN & "S")
+            AddLine(f, 1, C_HIN & "L")
+            AddLine(f, 2, C_HIN)
+            '1行目の単価を 80 に、3行目（標準原価）の金額を 95 に打ち替える
+            sh.Cells(1, 11).Value = 80D
+            Invoke(f, "SpdInput_On_Tanka", 0, True)
+            sh.Cells(5, 12).Value = 95D
+            '原価の基準日が変わった：全明細の原価単価を入れ直す
+            Invoke(f, "ResetGentanka_AllLine", "20260401")
+            Assert.Equal(70D, CDec(sh.Cells(1, 11).Value))
+            Assert.Equal(0D, CDec(sh.Cells(3, 11).Value))
+            Assert.Equal(95D, CDec(sh.Cells(5, 12).Value))
+        End Using
     End Sub
 
 End Class
