@@ -138,7 +138,7 @@ Partial Public Class InventoryEntryForm
                         End If
 
                         '単価(数量)少未満端数処理
-                        objNskBd.TANKA = Com07.COM07_RoundDecimal(objNskBd.TANKA, gKetaTANKA_SYOSU_CALC, m_MeisaiInput_Hin.KNG_HSU_FL, False)
+                        objNskBd.TANKA = Com07.COM07_RoundDecimal(objNskBd.TANKA, gKetaTANKA_SYOSU_CALC, SpdComm.GetCellValue_Integer(spd1_Main, intL + .Fld(32).Dan, .Fld(32).Retu), False)
                     Else
                         '総量単価を算出
                         If objNskBd.JUR = 0 Then
@@ -148,7 +148,7 @@ Partial Public Class InventoryEntryForm
                         End If
 
                         '単価(総量)少未満端数処理
-                        objNskBd.TANKA_JUR = Com07.COM07_RoundDecimal(objNskBd.TANKA_JUR, gKetaTANKA_SYOSU_CALC, m_MeisaiInput_Hin.KNG_HSU_FL, False)
+                        objNskBd.TANKA_JUR = Com07.COM07_RoundDecimal(objNskBd.TANKA_JUR, gKetaTANKA_SYOSU_CALC, SpdComm.GetCellValue_Integer(spd1_Main, intL + .Fld(32).Dan, .Fld(32).Retu), False)
                     End If
 
                     objNskBd.BIKOU = SpdComm.GetCellValue_String(spd1_Main, intL + .Fld(19).Dan, .Fld(19).Retu)

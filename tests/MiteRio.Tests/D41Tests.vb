@@ -163,4 +163,20 @@ Public Class D41Tests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub F5_RoundsWeightPriceByTheLinesItem()
+        AddMasters()
+        AddHin(C_HIN & "U", FKDef.genmGenkaHou.StandardCost, 0, FKDef.genmKngHsuFl.Up, 0D)
+        Using f As InventoryEntryForm = OpenReceipt()
+            AddLine(f, 0, C_HIN & "U")
+            Assert.Single(WithMessages(f, Sub() Invoke(f, "SubF5Syori")).Where(Function(m) m IsNot Nothing AndAlso m.StartsWith("登録した伝票No")))
+        End Using
+        '重量単価＝金額 100 ÷ 重量 3 を、その行の商品の金額端数処理（切り上げ）で
+        Dim ds As New DataSet
+        Assert.Equal(Com01Def.Com01Err.Ok, FK01.gcnnMain.ExecuteAdapter(
+            "SELECT B.TANKA_JUR FROM D42_NYUSYU_BD AS B INNER JOIN D41_NYUSYU_HD AS H ON H.KAISYA_CD = B.KAISYA_CD AND H.DATA_NO = B.DATA_NO" &
+            " WHERE H.KAISYA_CD = @kai AND H.NYUSOUKO_CD = @souko", ds, "D42", New SqlParameter("@kai", C_KAI), New SqlParameter("@souko", C_SOUKO)))
+        Assert.Equal(33.34D, CDec(ds.Tables("D42").Rows(0)("TANKA_JUR")))
+    End Sub
+
 End Class
