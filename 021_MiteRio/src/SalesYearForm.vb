@@ -89,8 +89,8 @@ Public Class SalesYearForm
                 If sIniDat = CStr(FormWindowState.Maximized) Then
                     '   最大化復元
                     Me.WindowState = FormWindowState.Maximized
-                Else
-                    '   最大化以外ではサイズ復元
+                ElseIf sIniDat <> CStr(FormWindowState.Minimized) Then
+                    '   最大化・最小化以外ではサイズ復元
                     '   Width
                     If Com05.Com05_IniGet(FK01.gstrMyPgIniFullPath, Me.Name, "GamenWidth", sIniDat) = 0 And sIniDat <> "" Then
                         ' A non-numeric ini value throws here. The error is shown and the list is

@@ -148,4 +148,20 @@ Public Class M02SalesYearTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ClosedMinimized_OpensOnScreenAgain()
+        '最小化のまま閉じた時に残る ini（最小化中の位置とサイズ）
+        For Each kv As String() In New String()() {New String() {"WindowState", CStr(CInt(FormWindowState.Minimized))},
+                New String() {"GamenWidth", "160"}, New String() {"GamenHeight", "28"}, New String() {"GamenTop", "-32000"}, New String() {"GamenLeft", "-32000"}}
+            Assert.Equal(0, Com05.Com05_IniSet(FK01.gstrMyPgIniFullPath, "SalesYearForm", kv(0), kv(1)))
+        Next
+        GetType(SalesYearForm).Assembly.GetType("MiteRio.MDL_M02_Main").GetField("m_clsHanbNdo").SetValue(Nothing, New CLS_C02_HanbNdo(FK01.gcnnMain))
+        Using f As New SalesYearForm()
+            f.m_kaisyaCd = C_KAI
+            f.Show()
+            Application.DoEvents()
+            Assert.True(f.Left > -32000 AndAlso f.Top > -32000 AndAlso f.Width > 160, f.Bounds.ToString)
+        End Using
+    End Sub
+
 End Class
