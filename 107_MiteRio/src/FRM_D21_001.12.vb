@@ -179,6 +179,10 @@ Partial Class FRM_D21_001
 
                 Case 7
                     If m_SpdInfo.Fld(7).IsYuko AndAlso m_SpdInfo.Fld(7).IsDisp Then
+                        ' The grid holds no lot flag, so it is read from the record's item (field 3).
+                        If FK02.FK02_Search_Hin(SpdComm.GetCellValue_String(spd1_Main, intTopRow + m_SpdInfo.Fld(3).Dan, m_SpdInfo.Fld(3).Retu), False) = 0 Then
+                            wkLotFl = FK02.gusrFK02_Hin.LOT_FL
+                        End If
                         With txtEditorStr_Cd
                             .MaxLength = 4
                             .ContentAlignment = ContentAlignment.MiddleLeft

@@ -123,6 +123,22 @@ Public Class D21Tests
         End Using
     End Sub
 
+    ''' <summary>ロット管理の商品（ロット区分 1、在庫要否 0）の明細で編集できない倉庫（項目7）のエディタを開くと、参照ボタンは出ない</summary>
+    <Fact>
+    Public Sub SoukoEditor_LotNotEditable_HidesSideButton()
+        AddMasters()
+        FK01.gcnnMain.RunSql("UPDATE M52_HIN SET LOT_FL = 1 WHERE KAISYA_CD = @kai AND HIN_CD = @cd", 0, New SqlParameter("@kai", C_KAI), New SqlParameter("@cd", C_HIN))
+        Using f As New FRM_D21_001()
+            StartOrder(f, Date.Today.AddDays(7), 10D)
+            Dim info As SpdComm2.gtypSpdInfo = CType(f.GetType().GetField("m_SpdInfo", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SpdComm2.gtypSpdInfo)
+            Dim sh As SheetView = CType(f.GetType().GetProperty("spd1_Main", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), SheetView)
+            Assert.False(SpdComm.GetCellState_Editable(sh, info.Fld(7).Dan, info.Fld(7).Retu))
+            Invoke(f, "ShowEditor", info.Fld(7).Dan, info.Fld(7).Retu, False, False)
+            Dim ed As Ctl_GcColorText = CType(f.GetType().GetField("m_curEditor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f), Ctl_GcColorText)
+            Assert.Equal(GrapeCity.Win.Editors.ButtonVisibility.NotShown, ed.SideButtons(0).Visible)
+        End Using
+    End Sub
+
     ''' <summary>在庫を持たない商品（在庫要否 0）の明細で編集できない倉庫（項目7）に Space：倉庫参照で本社の別の倉庫 ZT21W を選んでも、倉庫は元のまま</summary>
     <Fact>
     Public Sub Space_SoukoNotEditable_KeepsWarehouse()
