@@ -681,9 +681,11 @@ Partial Public Class CollectionMethodForm
             L_WK_MSG = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString() & vbCrLf & sf.GetMethod().Name
 
         Finally
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            If Not bgWorkerHyoji.IsBusy Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
             If L_WK_MSG <> "" Then
                 MessageBox.Show(L_WK_MSG, "回収・支払方法登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If

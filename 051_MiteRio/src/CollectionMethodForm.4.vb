@@ -302,9 +302,11 @@ Partial Public Class CollectionMethodForm
                 strErrMsg = ex.Message & vbNewLine & vbNewLine & .GetMethod.ReflectedType.ToString & vbNewLine & .GetMethod.Name
             End With
         Finally
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Ani_ProgressRev1.EndDsp()
+            If Not bgWorkerHyoji.IsBusy Then
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Ani_ProgressRev1.EndDsp()
+            End If
             If strErrMsg <> "" Then
                 MessageBox.Show(strErrMsg, "回収・支払方法登録", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If

@@ -71,11 +71,14 @@ Partial Public Class CollectionMethodForm
             wkMsg = ex.Message & vbCrLf & vbCrLf & sf.GetMethod.ReflectedType.ToString() & vbCrLf & sf.GetMethod.Name
         Finally
             '変更を元に戻す
-            Me.Enabled = True
             ' This sits in Finally, so the form is re-enabled, the cursor reset and the progress
-            ' animation ended even when the reload throws.
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            Call Ani_ProgressRev1.EndDsp()
+            ' animation ended even when the reload throws; while the reload's worker runs, its
+            ' completion does this instead.
+            If Not bgWorkerHyoji.IsBusy Then
+                Me.Enabled = True
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Call Ani_ProgressRev1.EndDsp()
+            End If
 
             ' The error dialog is shown only after the form has been restored.
             If (wkMsg <> "") Then

@@ -45,4 +45,32 @@ Public Class M23Tests
             Assert.Equal(1D, num.Value)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub F6_BackToList_KeepsTheFormDisabledWhileTheListReloads()
+        Using f As New CollectionMethodForm()
+            Dim enabledAfterF6 As Boolean = True
+            WithMessages(f,
+                Sub()
+                    f.Show()
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Do
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop While Not f.Enabled AndAlso sw.Elapsed.TotalSeconds < 20
+                    Invoke(f, "SubF7Syori")
+                    Invoke(f, "SubF6Syori")
+                    enabledAfterF6 = f.Enabled
+                End Sub,
+                Sub(texts)
+                    Dim sw As Stopwatch = Stopwatch.StartNew()
+                    Do
+                        Application.DoEvents()
+                        Threading.Thread.Sleep(20)
+                    Loop While Not f.Enabled AndAlso sw.Elapsed.TotalSeconds < 20
+                End Sub, DialogResult.Yes)
+            Assert.False(enabledAfterF6)
+            Assert.True(f.Enabled)
+        End Using
+    End Sub
 End Class
