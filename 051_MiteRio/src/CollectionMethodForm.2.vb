@@ -602,9 +602,9 @@ Partial Public Class CollectionMethodForm
                 .Cells(intInertRowIdx, 3).Value = 1   '回収加算月
                 .Cells(intInertRowIdx, 4).Text = "ヶ月後"
                 .Cells(intInertRowIdx, 5).Value = 99  '回収日
-                Dim strDefualt As String = CStr(0)        '配分方法
+                Dim strDefualt As String = CStr(0)        '回収種別
                 .Cells(intInertRowIdx, 6).Text = strDefualt
-                .Cells(intInertRowIdx, 7).Text = MstDef.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
+                .Cells(intInertRowIdx, 7).Text = MstDef.GetValListNm(m_listKaisyuSyuFl, strDefualt)        '回収種別
                 strDefualt = CStr(0)        '配分方法
                 .Cells(intInertRowIdx, 8).Text = strDefualt
                 .Cells(intInertRowIdx, 9).Text = MstDef.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
@@ -614,9 +614,9 @@ Partial Public Class CollectionMethodForm
                 .Cells(intInertRowIdx, 12).Value = 0   '回収加算月
                 .Cells(intInertRowIdx, 13).Text = "ヶ月後"
                 .Cells(intInertRowIdx, 14).Value = 0   '回収日
-                strDefualt = CStr(0)        '配分方法
+                strDefualt = CStr(0)        '回収種別
                 .Cells(intInertRowIdx, 15).Text = strDefualt
-                .Cells(intInertRowIdx, 16).Text = MstDef.GetValListNm(m_listHaibunHouFl, strDefualt)        '配分方法
+                .Cells(intInertRowIdx, 16).Text = MstDef.GetValListNm(m_listKaisyuSyuFl, strDefualt)        '回収種別
 
                 ' Runs last, on the fully filled row. A negative result leaves the return value at
                 ' -255.
