@@ -361,13 +361,13 @@ Partial Public Class PaymentDetailForm
             gusrFK12_ColPivt.Add(SpdExpCol)
         End If
 
-        ' Reads TK.GAIKOKU_FL: a value of 1 shows as overseas and anything else, NULL included,
+        ' Reads SK.GAIKOKU_FL: a value of 1 shows as overseas and anything else, NULL included,
         ' shows as domestic.
         If gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari Then
 
             SpdExpCol = New FK12.gtypExpCol
             SpdExpCol.JpnColNm = "国内・海外"
-            SpdExpCol.SqlColNm = "(CASE TK.GAIKOKU_FL WHEN 1 THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
+            SpdExpCol.SqlColNm = "(CASE SK.GAIKOKU_FL WHEN 1 THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
             SpdExpCol.SaveColNm = "GAIKOKU_FL_NM"
             SpdExpCol.XlsDataType = FK12.enmExpExcelFormat.xlText
             gusrFK12_ColPivt.Add(SpdExpCol)

@@ -812,7 +812,7 @@ Module PaymentDetailModule
                         CDSql = "RIGHT('         ' + CAST(H.DEN_NO AS varchar), 9)"
                         NMSql = ""
                     Case "国内/海外"
-                        CDSql = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Soto) & " THEN '海外' ELSE '国内' END)"
+                        CDSql = "(CASE SK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Soto) & " THEN '海外' ELSE '国内' END)"
                         NMSql = ""
                     Case "通貨"
                         CDSql = "H.TUKA_CD"
@@ -1885,7 +1885,7 @@ Module PaymentDetailModule
                 RET.cellWidth = 150
             Case "国内/海外"
                 RET.fieldNm = "GAIKOKU_FL_NM"
-                RET.fieldSQL = "(CASE TK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Soto) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
+                RET.fieldSQL = "(CASE SK.GAIKOKU_FL WHEN " & CStr(FKDef.genmGaikokuFl.Soto) & " THEN '海外' ELSE '国内' END) AS GAIKOKU_FL_NM"
                 RET.cellWidth = 90
 
             Case "FB作成区分"

@@ -89,6 +89,36 @@ Public Class LS04Tests
         End Using
     End Sub
 
+    ''' <summary>国内/海外で並べた合計表は、支払先（仕入先マスタ）の国内/海外で分かれる（相殺得意先の無い海外の支払先も海外に出る）</summary>
+    <Fact>
+    Public Sub Totals_ByDomesticOverseas_TakeTheSuppliersFlag()
+        Ins("M42_SIRSK", "SIRSK_CD,SIRSK_NM1,SIRSK_RM,SIHSK_CD,SIYO_KBN,GAIKOKU_FL", "Z04S2", "支払先Z04S2", "Z04S2", "Z04S2", 1, 1)
+        Ins("D81_SHA_HD", "DATA_NO,DEN_NO,DEN_YMD,SIHSK_CD,SIRSK_CD,TOTAL_KIN,CNTER", 990403, 990403, "20261215", "Z04S2", "Z04S2", 5000D, 0)
+        Ins("D82_SHA_BD", "DATA_NO,MEI_SEQ,LINE_NO,DENKU_CD,KIN,CNTER", 990403, 1, 1, "310", 5000D, 0)
+        Dim saved As Integer = FK01.gunyGAIKOKU_RIYO
+        FK01.gunyGAIKOKU_RIYO = FKDef.genmKyokaKbn.Ari
+        Try
+            Using f As New PaymentDetailForm()
+                f.Show()
+                Application.DoEvents()
+                Invoke(f, "JokenSelectChanged", "支払合計表")
+                Ctl(Of Ctl_GcColorCombo)(f, "cboKey1").SelectedIndex = 7 '国内/海外
+                Ctl(Of Ctl_GcColorCombo)(f, "cboKey2").SelectedIndex = 0
+                Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdFr").Text = "20261201"
+                Ctl(Of Ctl_GcColorDate)(f, "txtDenYmdTo").Text = "20261231"
+                Assert.Empty(WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(m) Application.DoEvents()))
+
+                Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMain").ActiveSheet
+                Dim rows = (From r In Enumerable.Range(0, sh.RowCount)
+                            Select String.Join("|", From c In Enumerable.Range(0, sh.ColumnCount) Select sh.Cells(r, c).Text.Trim())).ToList()
+                Assert.Contains(rows, Function(r) r.Contains("|海外|") AndAlso r.EndsWith("|5,000"))
+                Assert.Contains(rows, Function(r) r.Contains("|国内|") AndAlso r.EndsWith("|7,000"))
+            End Using
+        Finally
+            FK01.gunyGAIKOKU_RIYO = saved
+        End Try
+    End Sub
+
     <Fact>
     Public Sub Search_ReversedPeriod_IsRefused()
         Using f As New PaymentDetailForm()
