@@ -165,7 +165,7 @@ Partial Public Class FRM_F92_001
                         If Not (WR_CloudFileshare.Exists()) Then
                             WR_CloudFileshare.CreateIfNotExists()
 
-                            If Not (WR_CloudFileshare.Exists()) Then
+                            If WR_CloudFileshare.Exists() Then
                                 WR_CloudFileshare.Properties.Quota = CInt(m_WRKeiyakuInfo.KEIYAKU_SIZE)
                                 WR_CloudFileshare.SetProperties()
                                 WR_CloudFileshare.FetchAttributes()

@@ -1560,7 +1560,7 @@ Module MDL_FK30_WebReport
             If Not strFileShare.Exists Then
                 'CreateIfNotExistは失敗することがある（作成おわる前にExistsされるため）
                 strFileShare.CreateIfNotExists()
-                If Not strFileShare.Exists Then
+                If strFileShare.Exists Then
                     '取得サイズの更新（ストレージ契約時のサイズを設定）
                     strFileShare.Properties.Quota = CInt(m_WRKeiyakuInfo.KEIYAKU_SIZE)
                     'プロパティの更新

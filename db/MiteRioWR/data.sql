@@ -1,10 +1,10 @@
 -- WebReport database MiteRioWR (C15_UNYO WR_DB_NAME): base data in its plainest working form.
 -- The contract 001 (= C15_UNYO WR_KEIYAKU_ID; three characters, as the code's numbering takes it: CHOBO_ID is
--- KEIYAKU_ID + T_KBN + 9 digits, WebReport user names KEIYAKU_ID + 7 digits) with its contract-holder row (UserRole 1), its mail settings
+-- KEIYAKU_ID + T_KBN + 9 digits, WebReport user names KEIYAKU_ID + 7 digits) with its contract-holder row (UserRole 1; KEIYAKU_SIZE, the quota in GiB its new file share gets), its mail settings
 -- (SMTP on this machine) and the file-share settings row UNYO_ID 1 (account name and a local stand-in key).
 
 -- 契約者
-INSERT INTO ApplicationWRUsers (ID, USERNAME, USERROLE, KEIYAKU_ID, KEIYAKU_NM, KEIYAKU_SIZE, KEIYAKU_SIYO_KBN, KEIYAKU_KBN, KEIYAKU_KF_USERNAME, KEIYAKU_KF_TOKSK_CD, TK_YMD_S, TK_YMD_1, TK_YMD_2, KY_YMD_S, KY_YMD_1, KY_YMD_2, USERMAIL, TOKSK_SIYO_KBN, TOKSK_RM, TOKSK_MAIL_FL, TOKSK_USER_MAIL_1, TOKSK_USER_MAIL_2, TOKSK_USER_MAIL_3, PASSWORD, CONFIRMPASSWORD, TRK_YMD, MNT_YMD) VALUES ('0001', '0001', '1', '001', N'サンプル商事株式会社', '', '1', '', '', '', '', '', '', '', '', '', '', '1', '', '0', '', '', '', '', '', '2026-04-01 00:00:00', '2026-04-01 00:00:00');
+INSERT INTO ApplicationWRUsers (ID, USERNAME, USERROLE, KEIYAKU_ID, KEIYAKU_NM, KEIYAKU_SIZE, KEIYAKU_SIYO_KBN, KEIYAKU_KBN, KEIYAKU_KF_USERNAME, KEIYAKU_KF_TOKSK_CD, TK_YMD_S, TK_YMD_1, TK_YMD_2, KY_YMD_S, KY_YMD_1, KY_YMD_2, USERMAIL, TOKSK_SIYO_KBN, TOKSK_RM, TOKSK_MAIL_FL, TOKSK_USER_MAIL_1, TOKSK_USER_MAIL_2, TOKSK_USER_MAIL_3, PASSWORD, CONFIRMPASSWORD, TRK_YMD, MNT_YMD) VALUES ('0001', '0001', '1', '001', N'サンプル商事株式会社', '10', '1', '', '', '', '', '', '', '', '', '', '', '1', '', '0', '', '', '', '', '', '2026-04-01 00:00:00', '2026-04-01 00:00:00');
 GO
 
 -- ファイル共有の設定 (ローカルの代役)

@@ -73,4 +73,28 @@ Public Class DL11WebReportTests
         Assert.Equal(bytes, File.ReadAllBytes(Path.Combine(StoreDir(), row("UP_FILE_NM").ToString.Trim)))
     End Sub
 
+    ''' <summary>契約 ID の共有がまだないとき、アップロード（UploadWRChobo）が作った共有に契約サイズ（KEIYAKU_SIZE）の容量が付くこと（代替は容量を 保存先.meta\共有.quota に置く）</summary>
+    <Fact>
+    Public Sub UploadWRChobo_GivesANewShareTheContractSize()
+        Dim errMsg As String = ""
+        Assert.Equal(0, MDL_FK30_WebReport.ConnectToWebReportDB(errMsg))
+        Assert.Equal(0, MDL_FK30_WebReport.GetWRKeiyakuInfo(errMsg))
+        Assert.Equal(0, MDL_FK30_WebReport.GetWRAzureInfo(errMsg))
+        Dim dir As String = If(Environment.GetEnvironmentVariable("AZF_DIR"), "/tmp/azurefiles-standin")
+        Dim share As String = Path.Combine(dir, FK01.gunyWR_KEIYAKU_ID)
+        Dim quota As String = Path.Combine(dir & ".meta", FK01.gunyWR_KEIYAKU_ID & ".quota")
+        Dim oldQuota As String = If(File.Exists(quota), File.ReadAllText(quota), Nothing)
+        Dim pdf As String = Path.Combine(m_dir, "ZTAZF1.pdf")
+        File.WriteAllText(pdf, "%PDF-1.4")
+        If Directory.Exists(share) Then Directory.Move(share, share & ".ztazf")
+        Try
+            Assert.True(MDL_FK30_WebReport.UploadWRChobo("tk", C_USER, "DL11", "ZTAZF1", pdf, errMsg) = 0, errMsg)
+            Assert.Equal(MDL_FK30_WebReport.m_WRKeiyakuInfo.KEIYAKU_SIZE, File.ReadAllText(quota).Trim)
+        Finally
+            If Directory.Exists(share) Then Directory.Delete(share, True)
+            If Directory.Exists(share & ".ztazf") Then Directory.Move(share & ".ztazf", share)
+            If oldQuota IsNot Nothing Then File.WriteAllText(quota, oldQuota) Else File.Delete(quota)
+        End Try
+    End Sub
+
 End Class

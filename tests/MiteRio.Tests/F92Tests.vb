@@ -72,6 +72,21 @@ Public Class F92Tests
         Loop While sw.Elapsed.TotalSeconds < 30
     End Sub
 
+    ''' <summary>得意先 ZF92 を検索し、全て連携にして更新（F5、通知メールなし）したときのメッセージ</summary>
+    Private Shared Function Register(ByVal f As Form) As List(Of String)
+        f.Show()
+        WaitIdle(f)
+        Ctl(Of Ctl_GcCdBox)(f, "txtTokskCd").Text = "ZF92"
+        Ctl(Of Ctl_ColorRadio)(f, "radRenkeiKbn_All").Checked = True
+        Ctl(Of Ctl_ColorRadio)(f, "radRiyoKbn_All").Checked = True
+        WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(t) WaitIdle(f))
+        Ctl(Of CheckBox)(f, "chkMail").Checked = False
+        Return WithMessages(f, Sub()
+                                   Ctl(Of Button)(f, "btnAllRenkei").PerformClick()
+                                   Invoke(f, "SubF5Syori")
+                               End Sub, Sub(t) WaitIdle(f), DialogResult.Yes)
+    End Function
+
     <Fact>
     Public Sub F5_CreatesTheAccountItsShareFolderAndWritesItToTheCustomer()
         Using f As New FRM_F92_001()
@@ -128,6 +143,26 @@ Public Class F92Tests
         Dim sent As String() = Directory.GetFiles(mailDir, "*.eml").Where(Function(p) Not before.Contains(p)).
             Select(Function(p) File.ReadAllText(p)).Where(Function(t) t.Contains("zf92@localhost")).ToArray()
         Assert.Single(sent)
+    End Sub
+
+    ''' <summary>契約 ID の共有がまだないとき、F5 が作った共有に契約サイズ（KEIYAKU_SIZE）の容量が付くこと（代替は容量を 保存先.meta\共有.quota に置く）</summary>
+    <Fact>
+    Public Sub F5_GivesANewShareTheContractSize()
+        Dim dir As String = If(Environment.GetEnvironmentVariable("AZF_DIR"), "/tmp/azurefiles-standin")
+        Dim share As String = Path.Combine(dir, FK01.gunyWR_KEIYAKU_ID)
+        Dim quota As String = Path.Combine(dir & ".meta", FK01.gunyWR_KEIYAKU_ID & ".quota")
+        Dim oldQuota As String = If(File.Exists(quota), File.ReadAllText(quota), Nothing)
+        If Directory.Exists(share) Then Directory.Move(share, share & ".zf92")
+        Try
+            Using f As New FRM_F92_001()
+                Register(f)
+            End Using
+            Assert.Equal(MDL_FK30_WebReport.m_WRKeiyakuInfo.KEIYAKU_SIZE, File.ReadAllText(quota).Trim)
+        Finally
+            If Directory.Exists(share) Then Directory.Delete(share, True)
+            If Directory.Exists(share & ".zf92") Then Directory.Move(share & ".zf92", share)
+            If oldQuota IsNot Nothing Then File.WriteAllText(quota, oldQuota) Else File.Delete(quota)
+        End Try
     End Sub
 
 End Class
