@@ -337,6 +337,7 @@ Ng_Next:
             Dim st As New StackTrace()
             Dim sf As StackFrame = st.GetFrame(0)
             PO_ErrMsg = ex.Message & ControlChars.CrLf & ControlChars.CrLf & sf.GetMethod().ReflectedType.ToString() & ControlChars.CrLf & sf.GetMethod().Name
+            gcnnWReport.RollBack()
 
         Finally
             '終了処理

@@ -165,4 +165,27 @@ Public Class F92Tests
         End Try
     End Sub
 
+    ''' <summary>共有への呼び出しが例外になったとき（ストレージのキー違い）、F5 が始めた WebReport DB のトランザクションが戻され、作りかけのアカウントが残らないこと</summary>
+    <Fact>
+    Public Sub F5_RollsBackTheAccountWhenTheShareCallFails()
+        Dim errMsg As String = ""
+        MDL_FK30_WebReport.ConnectToWebReportDB(errMsg)
+        Dim ds As New DataSet
+        MDL_FK30_WebReport.gcnnWReport.ExecuteAdapter("SELECT ST_KEY FROM App_WR01_UNYO WHERE UNYO_ID = '1'", ds, "k")
+        Dim key As String = ds.Tables("k").Rows(0)(0).ToString.Trim
+        MDL_FK30_WebReport.gcnnWReport.RunSql("UPDATE App_WR01_UNYO SET ST_KEY = @key WHERE UNYO_ID = '1'", 0, New SqlParameter("@key", Convert.ToBase64String(New Byte(31) {})))
+        Try
+            Using f As New FRM_F92_001()
+                Assert.Contains(Register(f), Function(t) t IsNot Nothing AndAlso t.Contains("WRUserKousin"))
+            End Using
+            '更新に使った接続のまま、その得意先のアカウントが見えないこと
+            ds = New DataSet
+            MDL_FK30_WebReport.gcnnWReport.ExecuteAdapter("SELECT ID FROM ApplicationWRUsers WHERE USERMAIL = 'zf92@localhost'", ds, "u")
+            Assert.Equal(0, ds.Tables("u").Rows.Count)
+        Finally
+            MDL_FK30_WebReport.ConnectToWebReportDB(errMsg)
+            MDL_FK30_WebReport.gcnnWReport.RunSql("UPDATE App_WR01_UNYO SET ST_KEY = @key WHERE UNYO_ID = '1'", 0, New SqlParameter("@key", key))
+        End Try
+    End Sub
+
 End Class
