@@ -425,7 +425,7 @@ Ng_Next:
                             Dim typWRMailSAISOUSINHonbun As New gtypWRMailHonbun
 
                             typWRMailSAISOUSINHonbun = New gtypWRMailHonbun
-                            If GetWRMailHonbun("01_UserCreate", typWRMailSAISOUSINHonbun, PO_ErrMsg) < FK01.RTN_OK Then Exit For
+                            If GetWRMailHonbun("01_UserCreate", typWRMailSAISOUSINHonbun, PO_ErrMsg) < FK01.RTN_OK Then Exit Try
 
                             'メール本文の作成
                             Dim mimeMsg As New MimeMessage

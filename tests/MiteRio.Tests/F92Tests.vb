@@ -188,4 +188,27 @@ Public Class F92Tests
         End Try
     End Sub
 
+    ''' <summary>F10（メール再送）でメール本文マスタが読めないとき、再送の完了を告げず、その誤りを示すこと</summary>
+    <Fact>
+    Public Sub F10_ShowsAMissingMailTemplateInsteadOfCompleting()
+        Dim m As List(Of String)
+        Using f As New FRM_F92_001()
+            Register(f)
+            Ctl(Of Ctl_ColorRadio)(f, "radRenkeiKbn_Sumi").Checked = True
+            WithMessages(f, Sub() Ctl(Of Button)(f, "btnSearch").PerformClick(), Sub(t) WaitIdle(f))
+            Dim sh As SheetView = Ctl(Of FpSpread)(f, "spdMaster").ActiveSheet
+            sh.AddSelection(0, 0, 1, sh.ColumnCount)
+            Ctl(Of CheckBox)(f, "chkMail").Checked = True
+            Const C_SQL As String = "UPDATE App_WR03_MSG SET Title = @new WHERE Title = @old AND KEIYAKU_ID = @id"
+            MDL_FK30_WebReport.gcnnWReport.RunSql(C_SQL, 0, New SqlParameter("@new", "ZF92_UserCreate"), New SqlParameter("@old", "01_UserCreate"), New SqlParameter("@id", FK01.gunyWR_KEIYAKU_ID))
+            Try
+                m = WithMessages(f, Sub() Invoke(f, "SubF10Syori"), Sub(t) WaitIdle(f))
+            Finally
+                MDL_FK30_WebReport.gcnnWReport.RunSql(C_SQL, 0, New SqlParameter("@new", "01_UserCreate"), New SqlParameter("@old", "ZF92_UserCreate"), New SqlParameter("@id", FK01.gunyWR_KEIYAKU_ID))
+            End Try
+        End Using
+        Assert.DoesNotContain(m, Function(t) t IsNot Nothing AndAlso t.Contains("完了しました"))
+        Assert.Contains(m, Function(t) t IsNot Nothing AndAlso t.Contains("メール本文マスタ"))
+    End Sub
+
 End Class
